@@ -1,0 +1,308 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Public Class ApplyToMultipleForm
+    Inherits ChildFormSuperClass
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ApplyToMultipleForm))
+        Me.GradientPanel1 = New CalteNor.Common.Components.GradientPanel(Me.components)
+        Me.RibbonClientPanel1 = New DevComponents.DotNetBar.Ribbon.RibbonClientPanel()
+        Me.RibbonPanel1 = New DevComponents.DotNetBar.RibbonPanel()
+        Me.RibbonBar3 = New DevComponents.DotNetBar.RibbonBar()
+        Me.selectAllButton = New DevComponents.DotNetBar.ButtonItem()
+        Me.selectNoneButton = New DevComponents.DotNetBar.ButtonItem()
+        Me.selectBeforeButton = New DevComponents.DotNetBar.ButtonItem()
+        Me.selectAfterButton = New DevComponents.DotNetBar.ButtonItem()
+        Me.selectEvenButton = New DevComponents.DotNetBar.ButtonItem()
+        Me.invertSelectionButton = New DevComponents.DotNetBar.ButtonItem()
+        Me.RibbonBar2 = New DevComponents.DotNetBar.RibbonBar()
+        Me.PrintButton = New DevComponents.DotNetBar.ButtonItem()
+        Me.PrintMenuItem = New DevComponents.DotNetBar.ButtonItem()
+        Me.CopyToClipboardMenuItem = New DevComponents.DotNetBar.ButtonItem()
+        Me.ringsGroupBox = New System.Windows.Forms.GroupBox()
+        Me.ringSelectionControl = New MultiRingSelectionControl()
+        Me.parametersGroupBox = New System.Windows.Forms.GroupBox()
+        Me.abortButton = New System.Windows.Forms.Button()
+        Me.okButton = New System.Windows.Forms.Button()
+        Me.SuperTooltip1 = New DevComponents.DotNetBar.SuperTooltip()
+        Me.GradientPanel1.SuspendLayout()
+        Me.RibbonClientPanel1.SuspendLayout()
+        Me.RibbonPanel1.SuspendLayout()
+        Me.ringsGroupBox.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'GradientPanel1
+        '
+        resources.ApplyResources(Me.GradientPanel1, "GradientPanel1")
+        Me.GradientPanel1.Controls.Add(Me.RibbonClientPanel1)
+        Me.GradientPanel1.Controls.Add(Me.ringsGroupBox)
+        Me.GradientPanel1.Controls.Add(Me.parametersGroupBox)
+        Me.GradientPanel1.Controls.Add(Me.abortButton)
+        Me.GradientPanel1.Controls.Add(Me.okButton)
+        Me.GradientPanel1.EndColor = System.Drawing.Color.FromArgb(179, 212, 255)
+        Me.GradientPanel1.GradientAngle = 90.0!
+        Me.GradientPanel1.Name = "GradientPanel1"
+        Me.GradientPanel1.StartColor = System.Drawing.Color.FromArgb(227, 239, 255)
+        Me.SuperTooltip1.SetSuperTooltip(Me.GradientPanel1, CType(resources.GetObject("GradientPanel1.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
+        '
+        'RibbonClientPanel1
+        '
+        resources.ApplyResources(Me.RibbonClientPanel1, "RibbonClientPanel1")
+        Me.RibbonClientPanel1.CanvasColor = System.Drawing.SystemColors.Control
+        Me.RibbonClientPanel1.Controls.Add(Me.RibbonPanel1)
+        Me.RibbonClientPanel1.Name = "RibbonClientPanel1"
+        Me.RibbonClientPanel1.Style.Class = "RibbonMdiChildFormTabControl"
+        Me.RibbonClientPanel1.Style.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        Me.RibbonClientPanel1.StyleMouseDown.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        Me.RibbonClientPanel1.StyleMouseOver.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        Me.SuperTooltip1.SetSuperTooltip(Me.RibbonClientPanel1, CType(resources.GetObject("RibbonClientPanel1.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
+        '
+        'RibbonPanel1
+        '
+        resources.ApplyResources(Me.RibbonPanel1, "RibbonPanel1")
+        Me.RibbonPanel1.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
+        Me.RibbonPanel1.Controls.Add(Me.RibbonBar3)
+        Me.RibbonPanel1.Controls.Add(Me.RibbonBar2)
+        Me.RibbonPanel1.Name = "RibbonPanel1"
+        Me.RibbonPanel1.Style.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        Me.RibbonPanel1.StyleMouseDown.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        Me.RibbonPanel1.StyleMouseOver.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        Me.SuperTooltip1.SetSuperTooltip(Me.RibbonPanel1, CType(resources.GetObject("RibbonPanel1.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
+        '
+        'RibbonBar3
+        '
+        resources.ApplyResources(Me.RibbonBar3, "RibbonBar3")
+        Me.RibbonBar3.AutoOverflowEnabled = True
+        Me.RibbonBar3.AutoSizeIncludesTitle = True
+        '
+        '
+        '
+        Me.RibbonBar3.BackgroundMouseOverStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        '
+        '
+        '
+        Me.RibbonBar3.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        Me.RibbonBar3.ContainerControlProcessDialogKey = True
+        Me.RibbonBar3.DragDropSupport = True
+        Me.RibbonBar3.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.selectAllButton, Me.selectNoneButton, Me.selectBeforeButton, Me.selectAfterButton, Me.selectEvenButton, Me.invertSelectionButton})
+        Me.RibbonBar3.LicenseKey = "F962CEC7-CD8F-4911-A9E9-CAB39962FC1F"
+        Me.RibbonBar3.Name = "RibbonBar3"
+        Me.RibbonBar3.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
+        Me.SuperTooltip1.SetSuperTooltip(Me.RibbonBar3, CType(resources.GetObject("RibbonBar3.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
+        Me.RibbonBar3.TabStop = False
+        '
+        '
+        '
+        Me.RibbonBar3.TitleStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        '
+        '
+        '
+        Me.RibbonBar3.TitleStyleMouseOver.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        Me.RibbonBar3.VerticalItemAlignment = DevComponents.DotNetBar.eVerticalItemsAlignment.Middle
+        '
+        'selectAllButton
+        '
+        resources.ApplyResources(Me.selectAllButton, "selectAllButton")
+        Me.selectAllButton.BeginGroup = True
+        Me.selectAllButton.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
+        Me.selectAllButton.Image = My.Resources.Resources.AEGIS_List_Select_All_32x32
+        Me.selectAllButton.Name = "selectAllButton"
+        Me.selectAllButton.SubItemsExpandWidth = 14
+        Me.SuperTooltip1.SetSuperTooltip(Me.selectAllButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectAllButton.SuperToolTip"), resources.GetString("selectAllButton.SuperTooltip"), resources.GetString("selectAllButton.SuperTooltip1"), My.Resources.Resources.AEGIS_List_Select_All_32x32, CType(resources.GetObject("selectAllButton.SuperTooltip2"), System.Drawing.Image), CType(resources.GetObject("selectAllButton.SuperToolTip3"), DevComponents.DotNetBar.eTooltipColor)))
+        '
+        'selectNoneButton
+        '
+        resources.ApplyResources(Me.selectNoneButton, "selectNoneButton")
+        Me.selectNoneButton.Image = My.Resources.Resources.AEGIS_List_Select_None_32x32
+        Me.selectNoneButton.Name = "selectNoneButton"
+        Me.selectNoneButton.SubItemsExpandWidth = 14
+        Me.SuperTooltip1.SetSuperTooltip(Me.selectNoneButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectNoneButton.SuperToolTip"), resources.GetString("selectNoneButton.SuperTooltip"), resources.GetString("selectNoneButton.SuperTooltip1"), My.Resources.Resources.AEGIS_List_Select_None_32x32, CType(resources.GetObject("selectNoneButton.SuperTooltip2"), System.Drawing.Image), CType(resources.GetObject("selectNoneButton.SuperToolTip3"), DevComponents.DotNetBar.eTooltipColor)))
+        '
+        'selectBeforeButton
+        '
+        resources.ApplyResources(Me.selectBeforeButton, "selectBeforeButton")
+        Me.selectBeforeButton.Image = My.Resources.Resources.AEGIS_List_Select_Above_32x32
+        Me.selectBeforeButton.Name = "selectBeforeButton"
+        Me.selectBeforeButton.SubItemsExpandWidth = 14
+        Me.SuperTooltip1.SetSuperTooltip(Me.selectBeforeButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectBeforeButton.SuperToolTip"), resources.GetString("selectBeforeButton.SuperTooltip"), resources.GetString("selectBeforeButton.SuperTooltip1"), My.Resources.Resources.AEGIS_List_Select_Above_32x32, CType(resources.GetObject("selectBeforeButton.SuperTooltip2"), System.Drawing.Image), CType(resources.GetObject("selectBeforeButton.SuperToolTip3"), DevComponents.DotNetBar.eTooltipColor)))
+        '
+        'selectAfterButton
+        '
+        resources.ApplyResources(Me.selectAfterButton, "selectAfterButton")
+        Me.selectAfterButton.Image = My.Resources.Resources.AEGIS_List_Select_Below_32x32
+        Me.selectAfterButton.Name = "selectAfterButton"
+        Me.selectAfterButton.SubItemsExpandWidth = 14
+        Me.SuperTooltip1.SetSuperTooltip(Me.selectAfterButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectAfterButton.SuperToolTip"), resources.GetString("selectAfterButton.SuperTooltip"), resources.GetString("selectAfterButton.SuperTooltip1"), My.Resources.Resources.AEGIS_List_Select_Below_32x32, CType(resources.GetObject("selectAfterButton.SuperTooltip2"), System.Drawing.Image), CType(resources.GetObject("selectAfterButton.SuperToolTip3"), DevComponents.DotNetBar.eTooltipColor)))
+        '
+        'selectEvenButton
+        '
+        resources.ApplyResources(Me.selectEvenButton, "selectEvenButton")
+        Me.selectEvenButton.Image = My.Resources.Resources.AEGIS_List_EvenChecked_32x32
+        Me.selectEvenButton.Name = "selectEvenButton"
+        Me.selectEvenButton.SubItemsExpandWidth = 14
+        Me.SuperTooltip1.SetSuperTooltip(Me.selectEvenButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectEvenButton.SuperToolTip"), resources.GetString("selectEvenButton.SuperTooltip"), resources.GetString("selectEvenButton.SuperTooltip1"), My.Resources.Resources.AEGIS_List_EvenChecked_32x32, CType(resources.GetObject("selectEvenButton.SuperTooltip2"), System.Drawing.Image), CType(resources.GetObject("selectEvenButton.SuperToolTip3"), DevComponents.DotNetBar.eTooltipColor)))
+        '
+        'invertSelectionButton
+        '
+        resources.ApplyResources(Me.invertSelectionButton, "invertSelectionButton")
+        Me.invertSelectionButton.Image = My.Resources.Resources.AEGIS_List_Invert_Selection_32x32
+        Me.invertSelectionButton.Name = "invertSelectionButton"
+        Me.invertSelectionButton.SubItemsExpandWidth = 14
+        Me.SuperTooltip1.SetSuperTooltip(Me.invertSelectionButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("invertSelectionButton.SuperToolTip"), resources.GetString("invertSelectionButton.SuperTooltip"), resources.GetString("invertSelectionButton.SuperTooltip1"), My.Resources.Resources.AEGIS_List_Invert_Selection_32x32, CType(resources.GetObject("invertSelectionButton.SuperTooltip2"), System.Drawing.Image), CType(resources.GetObject("invertSelectionButton.SuperToolTip3"), DevComponents.DotNetBar.eTooltipColor)))
+        '
+        'RibbonBar2
+        '
+        resources.ApplyResources(Me.RibbonBar2, "RibbonBar2")
+        Me.RibbonBar2.AutoOverflowEnabled = True
+        Me.RibbonBar2.AutoSizeIncludesTitle = True
+        '
+        '
+        '
+        Me.RibbonBar2.BackgroundMouseOverStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        '
+        '
+        '
+        Me.RibbonBar2.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        Me.RibbonBar2.ContainerControlProcessDialogKey = True
+        Me.RibbonBar2.DragDropSupport = True
+        Me.RibbonBar2.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.PrintButton})
+        Me.RibbonBar2.LicenseKey = "F962CEC7-CD8F-4911-A9E9-CAB39962FC1F"
+        Me.RibbonBar2.Name = "RibbonBar2"
+        Me.RibbonBar2.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
+        Me.SuperTooltip1.SetSuperTooltip(Me.RibbonBar2, CType(resources.GetObject("RibbonBar2.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
+        Me.RibbonBar2.TabStop = False
+        '
+        '
+        '
+        Me.RibbonBar2.TitleStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        '
+        '
+        '
+        Me.RibbonBar2.TitleStyleMouseOver.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        Me.RibbonBar2.VerticalItemAlignment = DevComponents.DotNetBar.eVerticalItemsAlignment.Middle
+        '
+        'PrintButton
+        '
+        resources.ApplyResources(Me.PrintButton, "PrintButton")
+        Me.PrintButton.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
+        Me.PrintButton.Image = My.Resources.Resources.print_32x32
+        Me.PrintButton.Name = "PrintButton"
+        Me.PrintButton.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.PrintMenuItem, Me.CopyToClipboardMenuItem})
+        Me.PrintButton.SubItemsExpandWidth = 14
+        Me.SuperTooltip1.SetSuperTooltip(Me.PrintButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("PrintButton.SuperToolTip"), resources.GetString("PrintButton.SuperTooltip"), resources.GetString("PrintButton.SuperTooltip1"), My.Resources.Resources.print_32x32, CType(resources.GetObject("PrintButton.SuperTooltip2"), System.Drawing.Image), CType(resources.GetObject("PrintButton.SuperToolTip3"), DevComponents.DotNetBar.eTooltipColor)))
+        '
+        'PrintMenuItem
+        '
+        resources.ApplyResources(Me.PrintMenuItem, "PrintMenuItem")
+        Me.PrintMenuItem.Name = "PrintMenuItem"
+        Me.SuperTooltip1.SetSuperTooltip(Me.PrintMenuItem, CType(resources.GetObject("PrintMenuItem.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
+        '
+        'CopyToClipboardMenuItem
+        '
+        resources.ApplyResources(Me.CopyToClipboardMenuItem, "CopyToClipboardMenuItem")
+        Me.CopyToClipboardMenuItem.Name = "CopyToClipboardMenuItem"
+        Me.SuperTooltip1.SetSuperTooltip(Me.CopyToClipboardMenuItem, CType(resources.GetObject("CopyToClipboardMenuItem.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
+        '
+        'ringsGroupBox
+        '
+        resources.ApplyResources(Me.ringsGroupBox, "ringsGroupBox")
+        Me.ringsGroupBox.BackColor = System.Drawing.Color.Transparent
+        Me.ringsGroupBox.Controls.Add(Me.ringSelectionControl)
+        Me.ringsGroupBox.Name = "ringsGroupBox"
+        Me.SuperTooltip1.SetSuperTooltip(Me.ringsGroupBox, CType(resources.GetObject("ringsGroupBox.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
+        Me.ringsGroupBox.TabStop = False
+        '
+        'ringSelectionControl
+        '
+        resources.ApplyResources(Me.ringSelectionControl, "ringSelectionControl")
+        Me.ringSelectionControl.DataSource = Nothing
+        Me.ringSelectionControl.MakeLockedRingsUncheckable = False
+        Me.ringSelectionControl.Name = "ringSelectionControl"
+        Me.ringSelectionControl.RingSet = Nothing
+        Me.ringSelectionControl.SelectedRing = Nothing
+        Me.SuperTooltip1.SetSuperTooltip(Me.ringSelectionControl, CType(resources.GetObject("ringSelectionControl.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
+        '
+        'parametersGroupBox
+        '
+        resources.ApplyResources(Me.parametersGroupBox, "parametersGroupBox")
+        Me.parametersGroupBox.BackColor = System.Drawing.Color.Transparent
+        Me.parametersGroupBox.Name = "parametersGroupBox"
+        Me.SuperTooltip1.SetSuperTooltip(Me.parametersGroupBox, CType(resources.GetObject("parametersGroupBox.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
+        Me.parametersGroupBox.TabStop = False
+        '
+        'abortButton
+        '
+        resources.ApplyResources(Me.abortButton, "abortButton")
+        Me.abortButton.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.abortButton.Name = "abortButton"
+        Me.SuperTooltip1.SetSuperTooltip(Me.abortButton, CType(resources.GetObject("abortButton.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
+        Me.abortButton.UseVisualStyleBackColor = True
+        '
+        'okButton
+        '
+        resources.ApplyResources(Me.okButton, "okButton")
+        Me.okButton.Name = "okButton"
+        Me.SuperTooltip1.SetSuperTooltip(Me.okButton, CType(resources.GetObject("okButton.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
+        Me.okButton.UseVisualStyleBackColor = True
+        '
+        'SuperTooltip1
+        '
+        resources.ApplyResources(Me.SuperTooltip1, "SuperTooltip1")
+        Me.SuperTooltip1.LicenseKey = "F962CEC7-CD8F-4911-A9E9-CAB39962FC1F"
+        '
+        'ApplyToMultipleForm
+        '
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Controls.Add(Me.GradientPanel1)
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "ApplyToMultipleForm"
+        Me.SuperTooltip1.SetSuperTooltip(Me, CType(resources.GetObject("$this.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
+        Me.GradientPanel1.ResumeLayout(False)
+        Me.RibbonClientPanel1.ResumeLayout(False)
+        Me.RibbonPanel1.ResumeLayout(False)
+        Me.ringsGroupBox.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents GradientPanel1 As CalteNor.Common.Components.GradientPanel
+    Friend WithEvents abortButton As System.Windows.Forms.Button
+    Friend WithEvents okButton As System.Windows.Forms.Button
+    Friend WithEvents ringSelectionControl As MultiRingSelectionControl
+    Friend WithEvents ringsGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents parametersGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents SuperTooltip1 As DevComponents.DotNetBar.SuperTooltip
+    Private WithEvents RibbonClientPanel1 As DevComponents.DotNetBar.Ribbon.RibbonClientPanel
+    Private WithEvents RibbonPanel1 As DevComponents.DotNetBar.RibbonPanel
+    Friend WithEvents RibbonBar3 As DevComponents.DotNetBar.RibbonBar
+    Private WithEvents selectAllButton As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents selectNoneButton As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents selectBeforeButton As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents selectAfterButton As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents selectEvenButton As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents invertSelectionButton As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents RibbonBar2 As DevComponents.DotNetBar.RibbonBar
+    Private WithEvents PrintButton As DevComponents.DotNetBar.ButtonItem
+    Private WithEvents PrintMenuItem As DevComponents.DotNetBar.ButtonItem
+    Private WithEvents CopyToClipboardMenuItem As DevComponents.DotNetBar.ButtonItem
+End Class

@@ -1,0 +1,4 @@
+Partial Class AttenuationControl
+    Inherits Aegis.ControlledControl
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class BreakControl
+    Inherits Aegis.ControlledControl
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class BreakStepControl
+    Inherits ControlledControl
+
+End Class

@@ -1,0 +1,26 @@
+Public Class BulkOpSplitCharge
+    Implements IBulkParameter
+
+    Private _gs As GlobalSettings
+
+    ''' <summary>
+    ''' Writes both inputs as text into the global string map under the SplitCharge keys, with the
+    ''' distances joined by ".".
+    ''' </summary>
+    Public Sub SaveParameter() Implements IBulkParameter.SaveParameter
+        _gs.StringMap(SplitCharge.DISTANCE_FROM_COLLAR_KEY) = String.Join(".", DistanceFromCollars.Select(Function(x) x.ToString))
+        _gs.StringMap(SplitCharge.STEMMING_LENGTH_COLLAR_KEY) = StemmingLengthTextbox.Value.ToString()
+    End Sub
+
+    Public ReadOnly Property DistanceFromCollars As List(Of Double)
+        Get
+            Return DistanceFromCollarTextbox.Values
+        End Get
+    End Property
+
+    Public ReadOnly Property StemmingLength As Double
+        Get
+            Return StemmingLengthTextbox.Value
+        End Get
+    End Property
+End Class

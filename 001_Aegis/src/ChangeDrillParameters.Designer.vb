@@ -1,0 +1,419 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class ChangeDrillParameters
+    Inherits Aegis.ChildFormSuperClass
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+		Me.components = New System.ComponentModel.Container()
+		Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ChangeDrillParameters))
+		Me.GradientPanel1 = New CalteNor.Common.Components.GradientPanel(Me.components)
+		Me.RibbonClientPanel1 = New DevComponents.DotNetBar.Ribbon.RibbonClientPanel()
+		Me.RibbonPanel1 = New DevComponents.DotNetBar.RibbonPanel()
+		Me.RibbonBar3 = New DevComponents.DotNetBar.RibbonBar()
+		Me.selectAllButton = New DevComponents.DotNetBar.ButtonItem()
+		Me.selectNoneButton = New DevComponents.DotNetBar.ButtonItem()
+		Me.selectBeforeButton = New DevComponents.DotNetBar.ButtonItem()
+		Me.selectAfterButton = New DevComponents.DotNetBar.ButtonItem()
+		Me.selectEvenButton = New DevComponents.DotNetBar.ButtonItem()
+		Me.invertSelectionButton = New DevComponents.DotNetBar.ButtonItem()
+		Me.RibbonBar1 = New DevComponents.DotNetBar.RibbonBar()
+		Me.CopyRingPlanesButton = New DevComponents.DotNetBar.ButtonItem()
+		Me.FixedPivotSettingsButton = New DevComponents.DotNetBar.ButtonItem()
+		Me.OffsetModeButton = New DevComponents.DotNetBar.ButtonItem()
+		Me.RibbonBar2 = New DevComponents.DotNetBar.RibbonBar()
+		Me.PrintButton = New DevComponents.DotNetBar.ButtonItem()
+		Me.PrintMenuItem = New DevComponents.DotNetBar.ButtonItem()
+		Me.CopyToClipboardMenuItem = New DevComponents.DotNetBar.ButtonItem()
+		Me.ringsGroupBox = New System.Windows.Forms.GroupBox()
+		Me.ringSelectionControl = New Aegis.MultiRingSelectionControl()
+		Me.IndeterminateDrillingParametersControl1 = New Aegis.IndeterminateDrillingParametersControl()
+		Me.Cancel_Button = New System.Windows.Forms.Button()
+		Me.ApplyButton = New System.Windows.Forms.Button()
+		Me.OkButton = New System.Windows.Forms.Button()
+		Me.SuperTooltip1 = New DevComponents.DotNetBar.SuperTooltip()
+		Me.ButtonItem5 = New DevComponents.DotNetBar.ButtonItem()
+		Me.ButtonItem3 = New DevComponents.DotNetBar.ButtonItem()
+		Me.ButtonItem2 = New DevComponents.DotNetBar.ButtonItem()
+		Me.ButtonItem1 = New DevComponents.DotNetBar.ButtonItem()
+		Me.GradientPanel1.SuspendLayout()
+		Me.RibbonClientPanel1.SuspendLayout()
+		Me.RibbonPanel1.SuspendLayout()
+		Me.ringsGroupBox.SuspendLayout()
+		Me.SuspendLayout()
+		'
+		'GradientPanel1
+		'
+		Me.GradientPanel1.Controls.Add(Me.RibbonClientPanel1)
+		Me.GradientPanel1.Controls.Add(Me.ringsGroupBox)
+		Me.GradientPanel1.Controls.Add(Me.IndeterminateDrillingParametersControl1)
+		Me.GradientPanel1.Controls.Add(Me.Cancel_Button)
+		Me.GradientPanel1.Controls.Add(Me.ApplyButton)
+		Me.GradientPanel1.Controls.Add(Me.OkButton)
+		resources.ApplyResources(Me.GradientPanel1, "GradientPanel1")
+		Me.GradientPanel1.EndColor = System.Drawing.Color.FromArgb(CType(CType(179, Byte), Integer), CType(CType(212, Byte), Integer), CType(CType(255, Byte), Integer))
+		Me.GradientPanel1.GradientAngle = 90.0!
+		Me.GradientPanel1.Name = "GradientPanel1"
+		Me.GradientPanel1.StartColor = System.Drawing.Color.FromArgb(CType(CType(227, Byte), Integer), CType(CType(239, Byte), Integer), CType(CType(255, Byte), Integer))
+		'
+		'RibbonClientPanel1
+		'
+		Me.RibbonClientPanel1.CanvasColor = System.Drawing.SystemColors.Control
+		Me.RibbonClientPanel1.Controls.Add(Me.RibbonPanel1)
+		resources.ApplyResources(Me.RibbonClientPanel1, "RibbonClientPanel1")
+		Me.RibbonClientPanel1.Name = "RibbonClientPanel1"
+		'
+		'
+		'
+		Me.RibbonClientPanel1.Style.Class = ""
+		Me.RibbonClientPanel1.Style.CornerType = DevComponents.DotNetBar.eCornerType.Square
+		'
+		'
+		'
+		Me.RibbonClientPanel1.StyleMouseDown.CornerType = DevComponents.DotNetBar.eCornerType.Square
+		'
+		'
+		'
+		Me.RibbonClientPanel1.StyleMouseOver.CornerType = DevComponents.DotNetBar.eCornerType.Square
+		'
+		'RibbonPanel1
+		'
+		Me.RibbonPanel1.ColorSchemeStyle = CType(9, DevComponents.DotNetBar.eDotNetBarStyle)
+		Me.RibbonPanel1.Controls.Add(Me.RibbonBar3)
+		Me.RibbonPanel1.Controls.Add(Me.RibbonBar1)
+		Me.RibbonPanel1.Controls.Add(Me.RibbonBar2)
+		resources.ApplyResources(Me.RibbonPanel1, "RibbonPanel1")
+		Me.RibbonPanel1.Name = "RibbonPanel1"
+		'
+		'
+		'
+		Me.RibbonPanel1.Style.CornerType = DevComponents.DotNetBar.eCornerType.Square
+		'
+		'
+		'
+		Me.RibbonPanel1.StyleMouseDown.CornerType = DevComponents.DotNetBar.eCornerType.Square
+		'
+		'
+		'
+		Me.RibbonPanel1.StyleMouseOver.CornerType = DevComponents.DotNetBar.eCornerType.Square
+		'
+		'RibbonBar3
+		'
+		Me.RibbonBar3.AutoOverflowEnabled = True
+		Me.RibbonBar3.AutoSizeIncludesTitle = True
+		'
+		'
+		'
+		Me.RibbonBar3.BackgroundMouseOverStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+		'
+		'
+		'
+		Me.RibbonBar3.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+		Me.RibbonBar3.ContainerControlProcessDialogKey = True
+		resources.ApplyResources(Me.RibbonBar3, "RibbonBar3")
+		Me.RibbonBar3.DragDropSupport = True
+		Me.RibbonBar3.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.selectAllButton, Me.selectNoneButton, Me.selectBeforeButton, Me.selectAfterButton, Me.selectEvenButton, Me.invertSelectionButton})
+		Me.RibbonBar3.LicenseKey = "F962CEC7-CD8F-4911-A9E9-CAB39962FC1F"
+		Me.RibbonBar3.Name = "RibbonBar3"
+		Me.RibbonBar3.Style = CType(9, DevComponents.DotNetBar.eDotNetBarStyle)
+		Me.RibbonBar3.TabStop = False
+		'
+		'
+		'
+		Me.RibbonBar3.TitleStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+		'
+		'
+		'
+		Me.RibbonBar3.TitleStyleMouseOver.CornerType = DevComponents.DotNetBar.eCornerType.Square
+		Me.RibbonBar3.VerticalItemAlignment = DevComponents.DotNetBar.eVerticalItemsAlignment.Middle
+		'
+		'selectAllButton
+		'
+		Me.selectAllButton.BeginGroup = True
+		Me.selectAllButton.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
+		Me.selectAllButton.Image = My.Resources.Icons.AEGIS_List_Select_All_32x32
+		Me.selectAllButton.Name = "selectAllButton"
+		Me.selectAllButton.SubItemsExpandWidth = 14
+		Me.SuperTooltip1.SetSuperTooltip(Me.selectAllButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectAllButton.SuperTooltip"), resources.GetString("selectAllButton.SuperTooltip1"), resources.GetString("selectAllButton.SuperTooltip2"), My.Resources.Icons.AEGIS_List_Select_All_32x32, CType(resources.GetObject("selectAllButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectAllButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		'
+		'selectNoneButton
+		'
+		Me.selectNoneButton.Image = My.Resources.Icons.AEGIS_List_Select_None_32x32
+		Me.selectNoneButton.Name = "selectNoneButton"
+		Me.selectNoneButton.SubItemsExpandWidth = 14
+		Me.SuperTooltip1.SetSuperTooltip(Me.selectNoneButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectNoneButton.SuperTooltip"), resources.GetString("selectNoneButton.SuperTooltip1"), resources.GetString("selectNoneButton.SuperTooltip2"), My.Resources.Icons.AEGIS_List_Select_None_32x32, CType(resources.GetObject("selectNoneButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectNoneButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		resources.ApplyResources(Me.selectNoneButton, "selectNoneButton")
+		'
+		'selectBeforeButton
+		'
+		Me.selectBeforeButton.Image = My.Resources.Icons.AEGIS_List_Select_Above_32x32
+		Me.selectBeforeButton.Name = "selectBeforeButton"
+		Me.selectBeforeButton.SubItemsExpandWidth = 14
+		Me.SuperTooltip1.SetSuperTooltip(Me.selectBeforeButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectBeforeButton.SuperTooltip"), resources.GetString("selectBeforeButton.SuperTooltip1"), resources.GetString("selectBeforeButton.SuperTooltip2"), My.Resources.Icons.AEGIS_List_Select_Above_32x32, CType(resources.GetObject("selectBeforeButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectBeforeButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		'
+		'selectAfterButton
+		'
+		Me.selectAfterButton.Image = My.Resources.Icons.AEGIS_List_Select_Below_32x32
+		Me.selectAfterButton.Name = "selectAfterButton"
+		Me.selectAfterButton.SubItemsExpandWidth = 14
+		Me.SuperTooltip1.SetSuperTooltip(Me.selectAfterButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectAfterButton.SuperTooltip"), resources.GetString("selectAfterButton.SuperTooltip1"), resources.GetString("selectAfterButton.SuperTooltip2"), My.Resources.Icons.AEGIS_List_Select_Below_32x32, CType(resources.GetObject("selectAfterButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectAfterButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		'
+		'selectEvenButton
+		'
+		Me.selectEvenButton.Image = My.Resources.Icons.AEGIS_List_EvenChecked_32x32
+		Me.selectEvenButton.Name = "selectEvenButton"
+		Me.selectEvenButton.SubItemsExpandWidth = 14
+		Me.SuperTooltip1.SetSuperTooltip(Me.selectEvenButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectEvenButton.SuperTooltip"), resources.GetString("selectEvenButton.SuperTooltip1"), resources.GetString("selectEvenButton.SuperTooltip2"), My.Resources.Icons.AEGIS_List_EvenChecked_32x32, CType(resources.GetObject("selectEvenButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectEvenButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		'
+		'invertSelectionButton
+		'
+		Me.invertSelectionButton.Image = My.Resources.Icons.AEGIS_List_Invert_Selection_32x32
+		Me.invertSelectionButton.Name = "invertSelectionButton"
+		Me.invertSelectionButton.SubItemsExpandWidth = 14
+		Me.SuperTooltip1.SetSuperTooltip(Me.invertSelectionButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("invertSelectionButton.SuperTooltip"), resources.GetString("invertSelectionButton.SuperTooltip1"), resources.GetString("invertSelectionButton.SuperTooltip2"), My.Resources.Icons.AEGIS_List_Invert_Selection_32x32, CType(resources.GetObject("invertSelectionButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("invertSelectionButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		'
+		'RibbonBar1
+		'
+		Me.RibbonBar1.AutoOverflowEnabled = True
+		'
+		'
+		'
+		Me.RibbonBar1.BackgroundMouseOverStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+		'
+		'
+		'
+		Me.RibbonBar1.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+		Me.RibbonBar1.ContainerControlProcessDialogKey = True
+		resources.ApplyResources(Me.RibbonBar1, "RibbonBar1")
+		Me.RibbonBar1.DragDropSupport = True
+		Me.RibbonBar1.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.CopyRingPlanesButton, Me.FixedPivotSettingsButton, Me.OffsetModeButton})
+		Me.RibbonBar1.LicenseKey = "F962CEC7-CD8F-4911-A9E9-CAB39962FC1F"
+		Me.RibbonBar1.Name = "RibbonBar1"
+		Me.RibbonBar1.Style = CType(9, DevComponents.DotNetBar.eDotNetBarStyle)
+		'
+		'
+		'
+		Me.RibbonBar1.TitleStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+		'
+		'
+		'
+		Me.RibbonBar1.TitleStyleMouseOver.CornerType = DevComponents.DotNetBar.eCornerType.Square
+		'
+		'CopyRingPlanesButton
+		'
+		Me.CopyRingPlanesButton.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
+		Me.CopyRingPlanesButton.Image = My.Resources.Icons.clipboard_copy_ringplane_32x32
+		Me.CopyRingPlanesButton.Name = "CopyRingPlanesButton"
+		Me.CopyRingPlanesButton.SubItemsExpandWidth = 14
+		Me.SuperTooltip1.SetSuperTooltip(Me.CopyRingPlanesButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("CopyRingPlanesButton.SuperTooltip"), resources.GetString("CopyRingPlanesButton.SuperTooltip1"), resources.GetString("CopyRingPlanesButton.SuperTooltip2"), My.Resources.Icons.clipboard_copy_ringplane_32x32, CType(resources.GetObject("CopyRingPlanesButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("CopyRingPlanesButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		'
+		'FixedPivotSettingsButton
+		'
+		Me.FixedPivotSettingsButton.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
+		Me.FixedPivotSettingsButton.Image = My.Resources.Icons.fixed_pivots_24x24
+		Me.FixedPivotSettingsButton.Name = "FixedPivotSettingsButton"
+		Me.FixedPivotSettingsButton.SubItemsExpandWidth = 14
+		Me.SuperTooltip1.SetSuperTooltip(Me.FixedPivotSettingsButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("FixedPivotSettingsButton.SuperTooltip"), resources.GetString("FixedPivotSettingsButton.SuperTooltip1"), resources.GetString("FixedPivotSettingsButton.SuperTooltip2"), My.Resources.Icons.fixed_pivots_24x24, CType(resources.GetObject("FixedPivotSettingsButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("FixedPivotSettingsButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		'
+		'OffsetModeButton
+		'
+		Me.OffsetModeButton.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
+		Me.OffsetModeButton.Image = My.Resources.Icons.offset_32x32
+		Me.OffsetModeButton.Name = "OffsetModeButton"
+		Me.OffsetModeButton.SubItemsExpandWidth = 14
+		Me.SuperTooltip1.SetSuperTooltip(Me.OffsetModeButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("OffsetModeButton.SuperTooltip"), resources.GetString("OffsetModeButton.SuperTooltip1"), resources.GetString("OffsetModeButton.SuperTooltip2"), My.Resources.Icons.offset_48x48, CType(resources.GetObject("OffsetModeButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("OffsetModeButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		'
+		'RibbonBar2
+		'
+		Me.RibbonBar2.AutoOverflowEnabled = True
+		Me.RibbonBar2.AutoSizeIncludesTitle = True
+		'
+		'
+		'
+		Me.RibbonBar2.BackgroundMouseOverStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+		'
+		'
+		'
+		Me.RibbonBar2.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+		Me.RibbonBar2.ContainerControlProcessDialogKey = True
+		resources.ApplyResources(Me.RibbonBar2, "RibbonBar2")
+		Me.RibbonBar2.DragDropSupport = True
+		Me.RibbonBar2.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.PrintButton})
+		Me.RibbonBar2.LicenseKey = "F962CEC7-CD8F-4911-A9E9-CAB39962FC1F"
+		Me.RibbonBar2.Name = "RibbonBar2"
+		Me.RibbonBar2.Style = CType(9, DevComponents.DotNetBar.eDotNetBarStyle)
+		Me.RibbonBar2.TabStop = False
+		'
+		'
+		'
+		Me.RibbonBar2.TitleStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+		'
+		'
+		'
+		Me.RibbonBar2.TitleStyleMouseOver.CornerType = DevComponents.DotNetBar.eCornerType.Square
+		Me.RibbonBar2.VerticalItemAlignment = DevComponents.DotNetBar.eVerticalItemsAlignment.Middle
+		'
+		'PrintButton
+		'
+		Me.PrintButton.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
+		Me.PrintButton.Image = My.Resources.Icons.print_32x32
+		Me.PrintButton.Name = "PrintButton"
+		Me.PrintButton.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.PrintMenuItem, Me.CopyToClipboardMenuItem})
+		Me.PrintButton.SubItemsExpandWidth = 14
+		Me.SuperTooltip1.SetSuperTooltip(Me.PrintButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("PrintButton.SuperTooltip"), resources.GetString("PrintButton.SuperTooltip1"), resources.GetString("PrintButton.SuperTooltip2"), My.Resources.Icons.print_32x32, CType(resources.GetObject("PrintButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("PrintButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		'
+		'PrintMenuItem
+		'
+		Me.PrintMenuItem.Name = "PrintMenuItem"
+		resources.ApplyResources(Me.PrintMenuItem, "PrintMenuItem")
+		'
+		'CopyToClipboardMenuItem
+		'
+		Me.CopyToClipboardMenuItem.Name = "CopyToClipboardMenuItem"
+		resources.ApplyResources(Me.CopyToClipboardMenuItem, "CopyToClipboardMenuItem")
+		'
+		'ringsGroupBox
+		'
+		resources.ApplyResources(Me.ringsGroupBox, "ringsGroupBox")
+		Me.ringsGroupBox.BackColor = System.Drawing.Color.Transparent
+		Me.ringsGroupBox.Controls.Add(Me.ringSelectionControl)
+		Me.ringsGroupBox.Name = "ringsGroupBox"
+		Me.ringsGroupBox.TabStop = False
+		'
+		'ringSelectionControl
+		'
+		Me.ringSelectionControl.DataSource = Nothing
+		resources.ApplyResources(Me.ringSelectionControl, "ringSelectionControl")
+		Me.ringSelectionControl.MakeLockedRingsUncheckable = False
+		Me.ringSelectionControl.Name = "ringSelectionControl"
+		Me.ringSelectionControl.RingSet = Nothing
+		Me.ringSelectionControl.SelectedRing = Nothing
+		'
+		'IndeterminateDrillingParametersControl1
+		'
+		Me.IndeterminateDrillingParametersControl1.BackColor = System.Drawing.Color.Transparent
+		Me.IndeterminateDrillingParametersControl1.DisplayBaseUnits = True
+		resources.ApplyResources(Me.IndeterminateDrillingParametersControl1, "IndeterminateDrillingParametersControl1")
+		Me.IndeterminateDrillingParametersControl1.Name = "IndeterminateDrillingParametersControl1"
+		Me.IndeterminateDrillingParametersControl1.OffsetLineSpecified = False
+		'
+		'Cancel_Button
+		'
+		resources.ApplyResources(Me.Cancel_Button, "Cancel_Button")
+		Me.Cancel_Button.Name = "Cancel_Button"
+		Me.Cancel_Button.UseVisualStyleBackColor = True
+		'
+		'ApplyButton
+		'
+		resources.ApplyResources(Me.ApplyButton, "ApplyButton")
+		Me.ApplyButton.Name = "ApplyButton"
+		Me.ApplyButton.UseVisualStyleBackColor = True
+		'
+		'OkButton
+		'
+		resources.ApplyResources(Me.OkButton, "OkButton")
+		Me.OkButton.Name = "OkButton"
+		Me.OkButton.UseVisualStyleBackColor = True
+		'
+		'SuperTooltip1
+		'
+		resources.ApplyResources(Me.SuperTooltip1, "SuperTooltip1")
+		Me.SuperTooltip1.LicenseKey = "F962CEC7-CD8F-4911-A9E9-CAB39962FC1F"
+		'
+		'ButtonItem5
+		'
+		Me.ButtonItem5.Image = My.Resources.Icons.AEGIS_List_EvenChecked_32x32
+		Me.ButtonItem5.Name = "ButtonItem5"
+		Me.ButtonItem5.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ButtonItem3})
+		Me.ButtonItem5.SubItemsExpandWidth = 14
+		Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItem5, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonItem5.SuperTooltip"), resources.GetString("ButtonItem5.SuperTooltip1"), resources.GetString("ButtonItem5.SuperTooltip2"), My.Resources.Icons.AEGIS_List_EvenChecked_32x32, CType(resources.GetObject("ButtonItem5.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonItem5.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		'
+		'ButtonItem3
+		'
+		Me.ButtonItem3.Image = My.Resources.Icons.AEGIS_List_Select_Above_32x32
+		Me.ButtonItem3.Name = "ButtonItem3"
+		Me.ButtonItem3.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ButtonItem2})
+		Me.ButtonItem3.SubItemsExpandWidth = 14
+		Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItem3, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonItem3.SuperTooltip"), resources.GetString("ButtonItem3.SuperTooltip1"), resources.GetString("ButtonItem3.SuperTooltip2"), My.Resources.Icons.AEGIS_List_Select_Above_32x32, CType(resources.GetObject("ButtonItem3.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonItem3.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		'
+		'ButtonItem2
+		'
+		Me.ButtonItem2.Image = My.Resources.Icons.AEGIS_List_Select_None_32x32
+		Me.ButtonItem2.Name = "ButtonItem2"
+		Me.ButtonItem2.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ButtonItem1})
+		Me.ButtonItem2.SubItemsExpandWidth = 14
+		Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItem2, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonItem2.SuperTooltip"), resources.GetString("ButtonItem2.SuperTooltip1"), resources.GetString("ButtonItem2.SuperTooltip2"), My.Resources.Icons.AEGIS_List_Select_None_32x32, CType(resources.GetObject("ButtonItem2.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonItem2.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		resources.ApplyResources(Me.ButtonItem2, "ButtonItem2")
+		'
+		'ButtonItem1
+		'
+		Me.ButtonItem1.BeginGroup = True
+		Me.ButtonItem1.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
+		Me.ButtonItem1.Image = My.Resources.Icons.AEGIS_List_Select_All_32x32
+		Me.ButtonItem1.Name = "ButtonItem1"
+		Me.ButtonItem1.SubItemsExpandWidth = 14
+		Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItem1, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonItem1.SuperTooltip"), resources.GetString("ButtonItem1.SuperTooltip1"), resources.GetString("ButtonItem1.SuperTooltip2"), My.Resources.Icons.AEGIS_List_Select_All_32x32, CType(resources.GetObject("ButtonItem1.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonItem1.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		'
+		'ChangeDrillParameters
+		'
+		resources.ApplyResources(Me, "$this")
+		Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+		Me.Controls.Add(Me.GradientPanel1)
+		Me.HelpButton = True
+		Me.MaximizeBox = False
+		Me.MinimizeBox = False
+		Me.Name = "ChangeDrillParameters"
+		Me.GradientPanel1.ResumeLayout(False)
+		Me.RibbonClientPanel1.ResumeLayout(False)
+		Me.RibbonPanel1.ResumeLayout(False)
+		Me.ringsGroupBox.ResumeLayout(False)
+		Me.ResumeLayout(False)
+
+    End Sub
+	Friend WithEvents GradientPanel1 As CalteNor.Common.Components.GradientPanel
+	Friend WithEvents ringSelectionControl As Aegis.MultiRingSelectionControl
+	Friend WithEvents ringsGroupBox As System.Windows.Forms.GroupBox
+	Friend WithEvents Cancel_Button As System.Windows.Forms.Button
+	Friend WithEvents ApplyButton As System.Windows.Forms.Button
+	Friend WithEvents OkButton As System.Windows.Forms.Button
+	Friend WithEvents IndeterminateDrillingParametersControl1 As Aegis.IndeterminateDrillingParametersControl
+	Friend WithEvents SuperTooltip1 As DevComponents.DotNetBar.SuperTooltip
+	Private WithEvents RibbonClientPanel1 As DevComponents.DotNetBar.Ribbon.RibbonClientPanel
+	Private WithEvents RibbonPanel1 As DevComponents.DotNetBar.RibbonPanel
+	Friend WithEvents RibbonBar3 As DevComponents.DotNetBar.RibbonBar
+	Private WithEvents selectAllButton As DevComponents.DotNetBar.ButtonItem
+	Friend WithEvents selectNoneButton As DevComponents.DotNetBar.ButtonItem
+	Friend WithEvents selectBeforeButton As DevComponents.DotNetBar.ButtonItem
+	Friend WithEvents selectAfterButton As DevComponents.DotNetBar.ButtonItem
+	Friend WithEvents selectEvenButton As DevComponents.DotNetBar.ButtonItem
+	Friend WithEvents invertSelectionButton As DevComponents.DotNetBar.ButtonItem
+	Friend WithEvents RibbonBar1 As DevComponents.DotNetBar.RibbonBar
+	Friend WithEvents RibbonBar2 As DevComponents.DotNetBar.RibbonBar
+	Private WithEvents PrintButton As DevComponents.DotNetBar.ButtonItem
+	Private WithEvents PrintMenuItem As DevComponents.DotNetBar.ButtonItem
+	Private WithEvents CopyToClipboardMenuItem As DevComponents.DotNetBar.ButtonItem
+	Private WithEvents CopyRingPlanesButton As DevComponents.DotNetBar.ButtonItem
+	Private WithEvents FixedPivotSettingsButton As DevComponents.DotNetBar.ButtonItem
+	Private WithEvents OffsetModeButton As DevComponents.DotNetBar.ButtonItem
+	Friend WithEvents ButtonItem5 As DevComponents.DotNetBar.ButtonItem
+	Friend WithEvents ButtonItem3 As DevComponents.DotNetBar.ButtonItem
+	Friend WithEvents ButtonItem2 As DevComponents.DotNetBar.ButtonItem
+	Private WithEvents ButtonItem1 As DevComponents.DotNetBar.ButtonItem
+End Class

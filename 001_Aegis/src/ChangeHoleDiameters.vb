@@ -1,0 +1,49 @@
+Imports UUBase.Common.Core
+
+Public Class ChangeHoleDiameters
+    Inherits AbstractBulkOp
+
+#Region " Fields - Updated by InitBulkOp "
+
+    Private _bulkOpChangeHoleDiameter As BulkOpChangeHoleDiameter
+
+#End Region
+
+#Region " Overrides from AbstractBulkOp "
+
+    Protected Overrides Function BulkOpHoles(ByVal re As RingEntity, ByVal holes() As Hole) As Integer
+
+        'ChangeHoleDiamter of Hole to nd
+
+        Dim nd As Double = _bulkOpChangeHoleDiameter.HoleDiameter
+
+        Dim numholesupdated As Integer = 0
+        For Each h As Hole In holes
+
+            ' IsCheckedUnloaded alone applies to every hole, whether loaded or not.
+            If (h.Charges.Count > 0 AndAlso _bulkOpChangeHoleDiameter.IsCheckedLoaded) OrElse _bulkOpChangeHoleDiameter.IsCheckedUnloaded Then
+
+                ' Example: a diameter of 102 gives a radius of 0.051.
+                h.Radius = nd / 2000.0
+
+                'Now run through each charge on hole
+                For Each c As Charge In h.Charges
+                    'Check id all charges are smaller than the diameter of the hole
+                    c.Radius = Math.Min(c.Radius, h.Radius)
+                Next
+            End If
+        Next
+
+        ' The ring's drilling diameter is updated even when no hole matched.
+        If re.DrillingParameters IsNot Nothing Then
+            re.DrillingParameters.HoleDiameter = nd
+        End If
+
+        Return numholesupdated
+
+    End Function
+
+
+#End Region
+
+End Class

@@ -1,0 +1,51 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class CostModelSupergrid
+    Inherits System.Windows.Forms.UserControl
+
+    'UserControl overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(CostModelSupergrid))
+        Me.StromaGrid1 = New CalteNor.StromaGrid()
+        Me.SuspendLayout()
+        '
+        'StromaGrid1
+        '
+        Me.StromaGrid1.DataSource = Nothing
+        Me.StromaGrid1.DisplayBaseUnits = False
+        resources.ApplyResources(Me.StromaGrid1, "StromaGrid1")
+        Me.StromaGrid1.MainTitle = ""
+        Me.StromaGrid1.MaxNumberOfGroups = 4
+        Me.StromaGrid1.Name = "StromaGrid1"
+        Me.StromaGrid1.PreventNonNumericPaste = False
+        Me.StromaGrid1.RetainEmptyEntries = False
+        '
+        'CostModelSupergrid
+        '
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Controls.Add(Me.StromaGrid1)
+        Me.Name = "CostModelSupergrid"
+        Me.ResumeLayout(False)
+
+    End Sub
+
+    Friend WithEvents StromaGrid1 As CalteNor.StromaGrid
+End Class

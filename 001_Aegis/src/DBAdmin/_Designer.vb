@@ -1,0 +1,6 @@
+Namespace DBAdmin
+Partial Class MainForm
+    Inherits ChildFormSuperClass
+
+End Class
+End Namespace

@@ -1,0 +1,22 @@
+Imports CalteNor.Common.Components
+Imports UU_IO.Datamine.Readers
+
+Public Class DatamineForm
+
+    Private m_datamineReader As DatamineFileReader
+
+    Private Sub okButton_Click(sender As Object, e As EventArgs)
+        Dim str As String
+        m_datamineReader.Read()
+        str = m_datamineReader.ToString
+        TextBox1.Text = str
+    End Sub
+
+    ''' <summary>
+    ''' The Handles clause binds okButton's Click here, so pressing that button closes the window.
+    ''' </summary>
+    Private Sub cancelButton_Click(sender As Object, e As EventArgs) Handles okButton.Click
+        Me.Close()
+    End Sub
+
+End Class

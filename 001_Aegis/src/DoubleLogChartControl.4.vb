@@ -1,0 +1,504 @@
+Imports NCalc
+Imports System.Windows.Forms.DataVisualization.Charting
+Imports CalteNor.Visual
+Imports UUBase.Common.ObjectStyles
+Imports UUBase.Common.DesignStandards
+Imports UUBase.Common.Math.Geometry
+Imports UUBase.Common.Math.Units
+Imports System.ComponentModel
+Imports CalteNor
+
+Partial Public Class DoubleLogChartControl
+    Inherits System.Windows.Forms.UserControl
+    Implements IBaseOrTargetUnit
+    Implements INotifyPropertyChanged
+    Implements IDisplayDecimals
+
+    ''' <summary>
+    ''' These hold series names for NamedSeries1–3 and StsSeries. Being ReadOnly, they are fixed
+    ''' once the control has been constructed.
+    ''' </summary>
+    Private ReadOnly vsn As String
+    Private ReadOnly vso As String
+    Private ReadOnly vsp As String
+    Private ReadOnly vsq As String
+
+#Region " Chart Series, Legends, etc "
+
+#Region " Style Properties Relevant to series "
+    Private vue As LineStyle2
+    Private vuf As LineStyle2
+    Private vug As LineStyle2
+
+    ''' <summary>
+    ''' Same pattern as the other style handlers. This one redraws StsSeries from vud whatever the
+    ''' sender is.
+    ''' </summary>
+    Public Sub STSSeriesLineStyleChangedHandler(sender As Object, e As PropertyChangedEventArgs)
+        OnPropertyChanged(oRm.AwqD(44964))
+        UpdatePlot(StsSeries, vud)
+    End Sub
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property LineStyleFreeFaceSeries As LineStyle2
+        Get
+            ' The default style is read from the chart series on first access.
+            ' GetLineStyleDefaultOrThrow can throw, so reading this property before the series
+            ' exists fails. No PropertyChanged handler is attached here; only the setter
+            ' subscribes.
+            If vue Is Nothing Then
+                vue = GetLineStyleDefaultOrThrow(FreeFaceSeries)
+            End If
+
+            Return vue
+        End Get
+        Set(value As LineStyle2)
+            ' Assigning Nothing is ignored: the previous style and its subscription stay in place.
+            If value IsNot Nothing Then
+                ' Unsubscribe from the old style first, so edits to a style that has been replaced
+                ' no longer redraw this series.
+                If vue IsNot Nothing Then
+                    RemoveHandler vue.PropertyChanged, AddressOf FreeFaceSeriesLineStyleChangedHandler
+                End If
+
+                vue = value
+                ' Subscribe only after the field holds the new style, because the handler redraws
+                ' from the field, not from the sender.
+                AddHandler vue.PropertyChanged, AddressOf FreeFaceSeriesLineStyleChangedHandler
+
+                UpdatePlot(FreeFaceSeries, vue)
+                UpdatePlot(FreeFaceSeries, vue)
+
+                ' The series is redrawn before PropertyChanged is raised, so listeners see the
+                ' chart already updated.
+                OnPropertyChanged(oRm.AwqD(44968))
+            End If
+        End Set
+    End Property
+
+    Public Sub FreeFaceSeriesLineStyleChangedHandler(sender As Object, e As PropertyChangedEventArgs)
+        ' In the handler the order is reversed: listeners are notified before the series is
+        ' redrawn.
+        OnPropertyChanged(oRm.AwqD(44968))
+        UpdatePlot(FreeFaceSeries, vue)
+        UpdatePlot(FreeFaceSeries, vue)
+    End Sub
+
+    ' Trial Free Face 
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property LineStyleTrialFreeFaceSeries As LineStyle2
+        Get
+            ' Lazy default, as for the free-face style. This can throw if the series is missing.
+            If vuf Is Nothing Then
+                vuf = GetLineStyleDefaultOrThrow(TrialFreeFaceSeries)
+            End If
+
+            Return vuf
+        End Get
+        Set(value As LineStyle2)
+            If value IsNot Nothing Then
+
+                If vuf IsNot Nothing Then
+                    RemoveHandler vuf.PropertyChanged, AddressOf TrialFreeFaceSeriesLineStyleChangedHandler
+                End If
+
+                vuf = value
+
+                AddHandler vuf.PropertyChanged, AddressOf TrialFreeFaceSeriesLineStyleChangedHandler
+
+                UpdatePlot(TrialFreeFaceSeries, vuf)
+                UpdatePlot(TrialFreeFaceSeries, vuf)
+
+                OnPropertyChanged(oRm.AwqD(44972))
+            End If
+        End Set
+    End Property
+
+    Public Sub TrialFreeFaceSeriesLineStyleChangedHandler(sender As Object, e As PropertyChangedEventArgs)
+        OnPropertyChanged(oRm.AwqD(44972))
+        UpdatePlot(TrialFreeFaceSeries, vuf)
+        UpdatePlot(TrialFreeFaceSeries, vuf)
+    End Sub
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property LineStyleBoreholeWallSeries As LineStyle2
+        Get
+            ' Lazy default, as for the free-face style. This can throw if the series is missing.
+            If vug Is Nothing Then
+                vug = GetLineStyleDefaultOrThrow(BoreholeWallSeries)
+            End If
+
+            Return vug
+        End Get
+        Set(value As LineStyle2)
+            If value IsNot Nothing Then
+
+                If vug IsNot Nothing Then
+                    RemoveHandler vug.PropertyChanged, AddressOf BoreholeWallSeriesLineStyleChangedHandler
+                End If
+
+                vug = value
+                AddHandler vug.PropertyChanged, AddressOf BoreholeWallSeriesLineStyleChangedHandler
+
+                UpdatePlot(BoreholeWallSeries, vug)
+                UpdatePlot(BoreholeWallSeries, vug)
+                OnPropertyChanged(oRm.AwqD(44976))
+            End If
+        End Set
+    End Property
+
+    Public Sub BoreholeWallSeriesLineStyleChangedHandler(sender As Object, e As PropertyChangedEventArgs)
+        OnPropertyChanged(oRm.AwqD(44976))
+        UpdatePlot(BoreholeWallSeries, vug)
+        UpdatePlot(BoreholeWallSeries, vug)
+    End Sub
+#End Region
+
+#Region " Axis "
+    Private vuh As Boolean
+    ''' <summary>
+    ''' DefaultValue only guides the designer and does not initialise vuh. Hidden serialization
+    ''' means the designer never writes this value, so it must be set at run time.
+    ''' </summary>
+    <Category("Chart Formatting"), System.ComponentModel.Description("use comma separators for numbers later than 1,000."), DefaultValue(True)>
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property UseAxisCommaFormatting() As Boolean
+        Get
+            Return vuh
+        End Get
+        Set(ByVal value As Boolean)
+            vuh = value
+
+            ' Select Case True runs the first case whose expression is True. Exactly one of the
+            ' two cases matches any Boolean.
+            Select Case True
+                Case Not value
+                    ' String.Format is called here with no arguments, so any placeholder in the
+                    ' format string would raise a FormatException.
+                    Dim axisLabelStringNoComma As String = String.Format(oRm.AwqD(44980))
+                    ' Only the Y axis of the first chart area is changed; the X axis keeps its own
+                    ' label format.
+                    Chart1.ChartAreas(0).AxisY.LabelStyle.Format = axisLabelStringNoComma
+
+                Case value
+                    ' The argument is a run of 300 '#' characters, which is inserted into the
+                    ' format at its placeholder.
+                    Dim axisLabelStringWithComma As String = String.Format(oRm.AwqD(43936), New String("#"c, 300))
+                    Chart1.ChartAreas(0).AxisY.LabelStyle.Format = axisLabelStringWithComma
+            End Select
+        End Set
+    End Property
+#End Region
+
+#Region " Legend "
+    Private vui As Boolean
+    <Category("Chart Formatting"), DefaultValue(True)>
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property ShowLegend1() As Boolean
+        Get
+            Return vui
+        End Get
+        Set(ByVal value As Boolean)
+            vui = value
+            ' The legend is looked up by name on each access, so renaming it in the chart breaks
+            ' this setter.
+            Legend.Enabled = vui
+            OnPropertyChanged(oRm.AwqD(40844))
+        End Set
+    End Property
+
+    Private vuj As Boolean
+    <Category("Chart Formatting"), DefaultValue(True)>
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property ShowLegend2() As Boolean
+        Get
+            Return vuj
+        End Get
+        Set(ByVal value As Boolean)
+            vuj = value
+            OnPropertyChanged(oRm.AwqD(44984))
+        End Set
+    End Property
+
+    Private vuk As Boolean
+    <Category("Chart Formatting"), DefaultValue(True)>
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property ShowMarkerLegend() As Boolean
+        Get
+            Return vuk
+        End Get
+        Set(ByVal value As Boolean)
+            vuk = value
+            ' Legend3 is shown or hidden independently of the main legend.
+            Legend3.Enabled = value
+            OnPropertyChanged(oRm.AwqD(44988))
+        End Set
+    End Property
+
+    Private vul As Boolean
+    <Category("Chart Formatting"), DefaultValue(True)>
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property ShowMinorGridlines() As Boolean
+        Get
+            Return vul
+        End Get
+        Set(ByVal value As Boolean)
+            vul = value
+            ' The chart area is found by name here but by index 0 in UseAxisCommaFormatting. Both
+            ' must refer to the same area.
+            Chart1.ChartAreas(oRm.AwqD(27960)).AxisX.MinorGrid.Enabled = vul
+            ' Both axes always share one minor-grid setting.
+            Chart1.ChartAreas(oRm.AwqD(27960)).AxisY.MinorGrid.Enabled = vul
+            OnPropertyChanged(oRm.AwqD(40848))
+        End Set
+    End Property
+#End Region
+
+#Region " Chart        "
+
+    ''' <summary>
+    ''' This exposes the inner chart itself. Changes made through it bypass this control's
+    ''' properties and raise no PropertyChanged.
+    ''' </summary>
+    <Category("Chart")>
+    Public ReadOnly Property PrimaryChart As Chart
+        Get
+            Return Chart1
+        End Get
+    End Property
+
+    Private vum As List(Of Point3)
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Public ReadOnly Property IntersectPoints As List(Of Point3)
+        Get
+            ' The stored list itself is returned, so callers that modify it change the control's
+            ' data.
+            Return vum
+        End Get
+    End Property
+
+    Private vun As List(Of Point3)
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Public ReadOnly Property AltIntersectPoints As List(Of Point3)
+        Get
+            Return vun
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Public ReadOnly Property PointsOfInterestSeries As Series
+        Get
+            ' Each series accessor looks the series up by name on every read. Nothing is cached,
+            ' so removing or renaming a series in the chart makes its accessor fail.
+            Return Chart1.Series(oRm.AwqD(44860))
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Public ReadOnly Property OriginalReflectionPointSeries As Series
+        Get
+            Return Chart1.Series(oRm.AwqD(44800))
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Private ReadOnly Property Legend As Legend
+        Get
+            Return Chart1.Legends(oRm.AwqD(27984))
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Private ReadOnly Property Legend3 As Legend
+        Get
+            Return Chart1.Legends(oRm.AwqD(44784))
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Private ReadOnly Property BoreholeWallSeries As Series
+        Get
+            Return Chart1.Series(oRm.AwqD(44816))
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Private ReadOnly Property FreeFaceSeries As Series
+        Get
+            Return Chart1.Series(oRm.AwqD(44812))
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Private ReadOnly Property TrialFreeFaceSeries As Series
+        Get
+            Return Chart1.Series(oRm.AwqD(44856))
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Private ReadOnly Property ExtraSeries1 As Series
+        Get
+            Return Chart1.Series(oRm.AwqD(44872))
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Public ReadOnly Property FitSeries As Series
+        Get
+            Return Chart1.Series(oRm.AwqD(42316))
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Private ReadOnly Property ExtraSeries2 As Series
+        Get
+            Return Chart1.Series(oRm.AwqD(44840))
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Private ReadOnly Property ExtraSeries3 As Series
+        Get
+            Return Chart1.Series(oRm.AwqD(44820))
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Private ReadOnly Property ExtraSeries4 As Series
+        Get
+            Return Chart1.Series(oRm.AwqD(44824))
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Private ReadOnly Property ExtraSeries5 As Series
+        Get
+            Return Chart1.Series(oRm.AwqD(44808))
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Private ReadOnly Property ExtraSeries6 As Series
+        Get
+            Return Chart1.Series(oRm.AwqD(44848))
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Private ReadOnly Property ExtraSeries7 As Series
+        Get
+            Return Chart1.Series(oRm.AwqD(44852))
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Private ReadOnly Property ExtraSeries8 As Series
+        Get
+            Return Chart1.Series(oRm.AwqD(44844))
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Private ReadOnly Property ExtraSeries9 As Series
+        Get
+            Return Chart1.Series(oRm.AwqD(44864))
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Private ReadOnly Property ExtraSeries10 As Series
+        Get
+            Return Chart1.Series(oRm.AwqD(44832))
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Private ReadOnly Property ExtraSeries11 As Series
+        Get
+            Return Chart1.Series(oRm.AwqD(44868))
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Private ReadOnly Property NamedSeries1 As Series
+        Get
+            Return Chart1.Series(vsn)
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Private ReadOnly Property NamedSeries2 As Series
+        Get
+            Return Chart1.Series(vso)
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Private ReadOnly Property NamedSeries3 As Series
+        Get
+            Return Chart1.Series(vsp)
+        End Get
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
+    Private ReadOnly Property StsSeries As Series
+        Get
+            Return Chart1.Series(vsq)
+        End Get
+    End Property
+
+    Private vuo As Boolean
+
+    <DefaultValue(False)>
+    Public Property ShowSTS As Boolean
+        Get
+            Return vuo
+        End Get
+        Set(value As Boolean)
+            ' The field is stored before the full redraw and the notification, so listeners that
+            ' read ShowSTS see the new value.
+            vuo = value
+
+            UpdatePlot()
+            OnPropertyChanged(oRm.AwqD(44992))
+        End Set
+    End Property
+
+    Private vup As Boolean
+
+    <DefaultValue(False)>
+    Public Property ShowSCS As Boolean
+        Get
+            Return vup
+        End Get
+        Set(value As Boolean)
+            ' Same order as ShowSTS: store, redraw all series, then notify.
+            vup = value
+
+            UpdatePlot()
+            OnPropertyChanged(oRm.AwqD(44996))
+        End Set
+    End Property
+
+    Private vuq As Boolean
+
+    <DefaultValue(True)>
+    Public Property ShowDTS As Boolean
+        Get
+            Return vuq
+        End Get
+        Set(value As Boolean)
+            ' Same order as ShowSTS: store, redraw all series, then notify.
+            vuq = value
+
+            UpdatePlot()
+            OnPropertyChanged(oRm.AwqD(45000))
+        End Set
+    End Property
+
+#End Region
+
+#End Region
+
+End Class

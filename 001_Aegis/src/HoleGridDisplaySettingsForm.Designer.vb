@@ -1,0 +1,40 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class HoleGridDisplaySettingsForm
+    Inherits Aegis.AbstractTreeBasedOptionsForm
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(HoleGridDisplaySettingsForm))
+        Me.SuspendLayout()
+        '
+        'lable_title
+        '
+        Me.lable_title.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        '
+        'HoleGridDisplaySettingsForm
+        '
+        Me.AcceptButton = Nothing
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Name = "HoleGridDisplaySettingsForm"
+        Me.ResumeLayout(False)
+
+    End Sub
+End Class

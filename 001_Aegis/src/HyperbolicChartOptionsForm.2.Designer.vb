@@ -1,0 +1,50 @@
+Partial Class HyperbolicChartOptionsForm
+    Inherits Aegis.ChildFormSuperClass
+
+    Friend WithEvents PanelEx6 As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents btn_cancel As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btn_ok As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents PanelEx3 As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents AdvTree1 As DevComponents.AdvTree.AdvTree
+    Friend WithEvents NodeConnector1 As DevComponents.AdvTree.NodeConnector
+    Friend WithEvents ElementStyle1 As DevComponents.DotNetBar.ElementStyle
+    Friend WithEvents SuperTabControl1 As DevComponents.DotNetBar.SuperTabControl
+    Friend WithEvents SuperTabControlPanel4 As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents BVertexColorPickerButton As CalteNor.CustomColorPickerButton
+    Friend WithEvents AVertexColorPickerButton As CalteNor.CustomColorPickerButton
+    Friend WithEvents lbl_data_point As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_data_points As DevComponents.DotNetBar.LabelX
+    Friend WithEvents AsymptoteLineStylePickerButton As CalteNor.CustomLineStylePickerButton
+    Friend WithEvents lbl_reflected_fit_series As DevComponents.DotNetBar.LabelX
+    Friend WithEvents HyperbolicCurveLineStylePickerButton As CalteNor.CustomLineStylePickerButton
+    Friend WithEvents lbl_fit_series As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX8 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents tab_series_points_hyperbola As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents SuperTabControlPanel5 As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents LabelX14 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_minor_grid_lines As DevComponents.DotNetBar.LabelX
+    Friend WithEvents tab_general_hyperbola As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents SuperTabControlPanel2 As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents PanelEx7 As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents LabelX2 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents FocusPointColorPickerButton1 As CalteNor.CustomColorPickerButton
+    Friend WithEvents LabelX6 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents BoreholeColorPickerButton As CalteNor.CustomColorPickerButton
+    Friend WithEvents LabelX3 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_selected_point1 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX9 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX7 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents BreakAreaFillColorPickerButton3 As CalteNor.CustomColorPickerButton
+    Friend WithEvents PatternBurdenLineStylePickerButton As CalteNor.CustomLineStylePickerButton
+    Friend WithEvents node_hyperbolic_parent As DevComponents.AdvTree.Node
+    Friend WithEvents node_hyperbolic_general As DevComponents.AdvTree.Node
+    Friend WithEvents node_hyperbolic_display_style As DevComponents.AdvTree.Node
+    Friend WithEvents node_reflection_parent As DevComponents.AdvTree.Node
+    Friend WithEvents node_reflection_general As DevComponents.AdvTree.Node
+    Friend WithEvents node_reflection_display_styles As DevComponents.AdvTree.Node
+    Friend WithEvents SuperTabControlPanel1 As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents LabelX16 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents cbo_y_axis_number_format As CalteNor.AegisComboBox
+    Friend WithEvents ComboItem1 As DevComponents.Editors.ComboItem
+    Friend WithEvents ComboItem2 As DevComponents.Editors.ComboItem
+End Class

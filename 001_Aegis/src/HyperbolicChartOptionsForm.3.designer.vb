@@ -1,0 +1,53 @@
+Partial Class HyperbolicChartOptionsForm
+    Inherits ChildFormSuperClass
+
+    Friend WithEvents LabelX17 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX18 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX19 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX20 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX21 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX23 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents tab_general_reflection As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents SuperTabControlPanel3 As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents DCSLineStylePickerButton As CalteNor.CustomLineStylePickerButton
+    Friend WithEvents lbl_dcs As DevComponents.DotNetBar.LabelX
+    Friend WithEvents DTSLineStylePickerButton As CalteNor.CustomLineStylePickerButton
+    Friend WithEvents lbl_dts As DevComponents.DotNetBar.LabelX
+    Friend WithEvents SCSLineStylePickerButton As CalteNor.CustomLineStylePickerButton
+    Friend WithEvents lbl_scs As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_sts As DevComponents.DotNetBar.LabelX
+    Friend WithEvents STSLineStylePickerButton As CalteNor.CustomLineStylePickerButton
+    Friend WithEvents LabelX24 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX25 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents FreeFaceLineStylePickerButton As CalteNor.CustomLineStylePickerButton
+    Friend WithEvents lbl_free_face As DevComponents.DotNetBar.LabelX
+    Friend WithEvents BoreholeLineStylePickerButton As CalteNor.CustomLineStylePickerButton
+    Friend WithEvents lbl_borehole_wall As DevComponents.DotNetBar.LabelX
+    Friend WithEvents tab_reflection_display_styles As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents BlastRadiusLineStylePickerButton1 As CalteNor.CustomLineStylePickerButton
+    Friend WithEvents LabelX43 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents HyperbolicLengthLineStylePickerButton1 As CalteNor.CustomLineStylePickerButton
+    Friend WithEvents LabelX1 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX10 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents BreakAreaFontTextStylePickerButton2 As CalteNor.CustomTextStylePickerButton
+    Friend WithEvents LabelX15 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX28 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents di_y_min As DevComponents.Editors.IntegerInput
+    Friend WithEvents di_x_min As DevComponents.Editors.DoubleInput
+    Friend WithEvents LabelX30 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX11 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX4 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX13 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents cbo_units As CalteNor.EnumerationComboBox
+    Friend WithEvents chk_MinorGridlines As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chk_show_legend As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chk_show_break_area As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chk_fill_break_area As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chk_show_focus_point As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chk_show_b_vertices As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chk_transparent_marker_legend As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chk_show_marker_legend As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chk_show_data_legend As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chk_show_minor_grid_lines As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents cbo_reflection_chart_units As CalteNor.EnumerationComboBox
+End Class

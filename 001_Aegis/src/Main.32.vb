@@ -1,0 +1,68 @@
+Imports System.ComponentModel
+Imports Aegis.Licensing.Managers
+Imports DevComponents.Charting
+Imports DevComponents.DotNetBar
+Imports DevComponents.DotNetBar.Controls
+Imports DevComponents.DotNetBar.Metro
+Imports calmeZo.Aegis.Base
+Imports calmeZo.GlobalResources
+Imports calmeZo.Licensing.Client.Services
+Imports calmeZo.Licensing.Common.Enums
+Imports calmeZo.Licensing.Common.Extensions
+Imports calmeZo.Licensing.Common.Models
+Imports Microsoft.Win32
+
+Partial Public Class Main
+    Inherits Office2007RibbonForm
+    Implements IParentForm, INotifyPropertyChanged
+
+    Private Async Sub btn_borrow_analyzer_Click(
+                          ByVal sender As Object,
+                          ByVal e As EventArgs) Handles btn_borrow_analyzer.Click
+
+        Dim bin As Boolean
+        Dim canEdit As Boolean
+
+        ' Stays disabled on both early exits and is re-enabled only after a lock attempt has run.
+        Me.btn_unlock_all.Enabled = False
+
+        bin = Await LicensingService.Client.IsAnalyzerAvailable
+        ' False when no licence or settings are loaded, or when they start read-only; both buttons
+        ' then stay disabled.
+        canEdit = _license?.LicenseSettings IsNot Nothing AndAlso Not _license.LicenseSettings.ReadOnlyModeOnStartup
+        Me.btn_borrow_analyzer.Enabled = Not bin AndAlso canEdit
+        Me.btn_return_analyzer.Enabled = bin AndAlso canEdit
+        If bin Then
+
+            Exit Sub
+
+        End If
+
+        ' Both buttons stay off while the server check and lock request are awaited, so repeat
+        ' clicks cannot start a second request.
+        Me.btn_borrow_analyzer.Enabled = False
+        Me.btn_return_analyzer.Enabled = False
+
+        Dim status = Await LicensingService.Client.CheckWebServerStatusAsync
+        If status = WebServerStatus.Offline Then
+
+            MessageBox.Show(Me, My.Resources.UI_Strings.str_AegisIsNotCurrentlyConnectedToTheServerPleaseMakeSureTheServerIsRunningAndYouAreConnectedBeforeAttemptingToLockAnAnalyzerLicense, My.Resources.UI_Strings.str_Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ' Re-query so the buttons show the current holding state instead of staying disabled.
+            bin = Await LicensingService.Client.IsAnalyzerAvailable
+            Me.btn_borrow_analyzer.Enabled = Not bin AndAlso canEdit
+            Me.btn_return_analyzer.Enabled = bin AndAlso canEdit
+            Exit Sub
+
+        End If
+
+        Await AegisLicenseManager.ClientServerLicenseManager.AttemptLockAnalyzerLicense()
+        ' The lock outcome is read back from availability, not from the lock call.
+        bin = Await LicensingService.Client.IsAnalyzerAvailable
+
+        Me.btn_borrow_analyzer.Enabled = Not bin AndAlso canEdit
+        Me.btn_return_analyzer.Enabled = bin AndAlso canEdit
+        Me.btn_unlock_all.Enabled = True
+
+    End Sub
+
+End Class

@@ -1,0 +1,333 @@
+Imports System.ComponentModel
+Imports System.IO
+Imports Aegis.Licensing.EventArguments
+Imports DevComponents.DotNetBar
+
+Partial Public Class Main
+    Inherits DevComponents.DotNetBar.Office2007RibbonForm
+
+    Private Sub MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+        AssignDefaultRepository()
+        InitializeMenus()
+
+        'get settings from My.Settings
+        If myu.SizeMap.ContainsKey(String.Format(MAIN_FORM_SIZE_FORMAT, Name)) Then
+
+            ' The stored tuple holds size, window state and location in that order. If the saved
+            ' location is no longer on any visible screen, the window is centred on the primary
+            ' screen instead.
+            With myu.SizeMap(String.Format(MAIN_FORM_SIZE_FORMAT, Name))
+                Size = .Item1
+                WindowState = .Item2
+                Location = .Item3
+                If Not FormCommonMethods.IsFormVisible(Me) Then Location = FormCommonMethods.DetermineScreenCenterRelativeToWindow(Screen.PrimaryScreen, Me)
+            End With
+
+        End If
+
+        mybindingcontroller = New CalteNor.Common.Databinding.RecursiveDataBindingController(myu)
+
+        With mybindingcontroller.BindingProperty("myu")
+            .Add(Me.ProjectTreeControl, "ItemSelectionSet", "ItemSelectionSet")
+            .Add(Me.CadViewport, "ViewBar", "ViewBar")
+            .Add(Me.CadViewport, "Layout", "Layout")
+            .Add(Me.CadViewport, "ActiveLayer", "ActiveLayer")
+            .Add(Me.CadViewport, "CadLayout", "CadLayout")
+            .Add(Me.CadViewport, "ActiveElement", "ActiveElement")
+            .Add(Me.CadViewport, "DisplaySet", "DisplaySet")
+            .Add(Me.CadViewport, "LayerSet", "LayerSet")
+            .Add(Me.CadViewport, "RenderMode", "RenderMode")
+            .Add(Me.CadViewport, "LineTypeControl", "LineTypeSet")
+            .Add(Me.CadViewport, "Origin", "Origin")
+            .Add(Me.CadViewport, "ViewRotation", "ViewRotation")
+            .Add(Me, "myu", "myu")
+            .Add(Me, "BeginNewRing", "BeginNewRing")
+            .Add(Me, "ReviseGeometryInfo", "RingGeometryVisible")
+
+            .Add(Me, "BindingProject", "BindingProject")
+            ' The bindings added through this controller resolve against BindingProject, not
+            ' against myu directly.
+            Dim grpPortBinding As CalteNor.Common.Databinding.RecursiveDataBindingController = .BindingProperty("BindingProject")
+            grpPortBinding.Add(Me, "PortCollection", "PortCollection")
+            grpPortBinding.Add(Me, "RingCollection", "RingCollection")
+            grpPortBinding.Add(Me, "RecordProvider", "RecordProvider")
+            grpPortBinding.Add(Me, "KeepWindowOpen", "KeepWindowOpen")
+            grpPortBinding.Add(Me, "FilePath", "FilePath")
+            grpPortBinding.Add(Me, "CurrentDirectory", "CurrentDirectory")
+            grpPortBinding.Add(Me, "ActivityMessage", "ActivityMessage")
+
+            ' Bound at the myu level, not under BindingProject, even though it follows those
+            ' lines.
+            .Add(Me, "EnableUI", "EnableUI")
+        End With
+
+        With mybindingcontroller.BindingProperty("myu").BindingProperty("ActiveRingControl")
+            .Add(Me, "ActiveRingEntity", "ActiveRingEntity")
+            .Add(Me, ACTIVEDRILLHOLE, ACTIVEDRILLHOLE)
+            .Add(Me, "ActiveStopeEntity", "ActiveStopeEntity")
+            .Add(Me, "ActiveRepository", "ActiveRepository")
+            .Add(Me, DrillRowLayout, DrillRowLayout)
+        End With
+
+        ' Both items reflect one boolean, so exactly one of them is checked.
+        mi_sort_hole_list_ccw.Checked = Not myu.Theme.SortHoleListingsTableCW
+        mi_sort_hole_list_cw.Checked = myu.Theme.SortHoleListingsTableCW
+
+        ' The handler is raised for any Theme property change, not only the sort order.
+        AddHandler myu.Theme.PropertyChanged, AddressOf On_HoleLayoutSortOrder_Changed
+
+        AddHandler MeshSelectionState.getInstance().MeshSelected, AddressOf On_MeshSelected_TriggerAction
+
+        myStateManager = New StateManager(Me.CadViewport, myu, Me)
+
+        ' Each tool state is tied to a button or menu item. The same state instance may be
+        ' registered with both, as with the reference line, target line and polyline states.
+        With myStateManager
+            .AddState(MeshSelectionState.getInstance, Me.WireframePropertiesButton)
+            .AddState(TransparencyToggleState.getInstance(), ToggleTransparencyButton)
+            .AddState(SpecifyMeshState.getInstance(AegisMesh.MeshType.Void), SelectVoidsButton)
+            .AddState(SpecifyMeshState.getInstance(AegisMesh.MeshType.StopeOutline), SelectStopeOutlineButton)
+            .AddState(SpecifyMeshState.getInstance(AegisMesh.MeshType.Contact), SelectOreContactButton)
+            .AddState(NewReferenceLineFromElevationState.getInstance(), PlaceReferenceLineButton)
+            .AddMenuItemState(NewReferenceLineFromElevationState.getInstance(), ElevationRefLineMenuItem)
+            .AddMenuItemState(NewReferenceLineFromTopViewState.getInstance(), TopViewRefLineMenuItem)
+            .AddState(NewTargetLineFromElevationState.getInstance(), targetLineButton)
+            .AddMenuItemState(NewTargetLineFromElevationState.getInstance(), DrillDirection_FromElevationMenuItem)
+            .AddMenuItemState(NewTargetLineFromTopViewState.getInstance(), DrillDirection_FromTopVIewMenuItem)
+            .AddState(NewPolylineFromElevationState.getInstance(), newPolylineButton)
+            .AddMenuItemState(NewPolylineFromElevationState.getInstance(), Polyline_FromElevationMenuItem)
+            .AddMenuItemState(NewPolylineFromTopViewState.getInstance(), Polyline_FromTopViewMenuItem)
+            .AddMenuItemState(ExtrudeMeshState.getInstance(), VerticalPlaneExtrudeMenuItem)
+
+            .AddState(DeleteMeshState.getInstance(), DeleteWireframesButton)
+            .AddState(ExportMeshState.getInstance(), ExportWireframesButton)
+            .AddState(MeshColorState.getInstance, WireframeColorButton)
+
+            .AddState(AssignMeshToBlastState.getInstance, assignMeshToBlastButton)
+            .AddState(MeshCleanState.getInstance, MeshWeldButton)
+            .AddMenuItemState(MeshVoxelizeState.getInstance, btn_voxelize)
+            .AddState(NewPlaneFromTopViewState.getInstance(), VerticalPlaneButton)
+            .AddState(NewPlaneFromElevationState.getInstance(), HorizontalPlaneButton)
+            .AddState(SplitMeshByPlaneState.getInstance(Me), bi_split_single_plane)
+        End With
+
+        ' Sorted by file name without folder or extension before wrapping. BindingList wraps this
+        ' list rather than copying it, so later edits through recentDocumentsList change
+        ' myu.RecentDocuments too.
+        myu.RecentDocuments.Sort(Function(a, b) Path.GetFileNameWithoutExtension(a.FileName).CompareTo(Path.GetFileNameWithoutExtension(b.FileName)))
+        recentDocumentsList = New BindingList(Of ProjectHeader)(myu.RecentDocuments)
+
+        InitializeRecentFilesList()
+        ' Attached only after InitializeRecentFilesList has run, so that call never reaches
+        ' OnRecentDocumentsListChanged.
+        AddHandler recentDocumentsList.ListChanged, AddressOf OnRecentDocumentsListChanged
+
+        longSectionLayoutControl = New StopeLayoutControl(myu, Me, myStateManager, StopeLayoutControl.ViewType.LongSection)
+        planViewLayoutControl = New StopeLayoutControl(myu, Me, myStateManager, StopeLayoutControl.ViewType.PlanView)
+        stopeLayoutGrid = New StopeLayoutGrid(myu, Me)
+
+        holeLayoutControl = New HoleLayoutControl(myu, Me, myStateManager)
+
+        holeGridControl = New HoleGridControl(myu, Me)
+
+        chargeGrid = New ChargeGrid(myu, Me)
+        primingPointGrid = New PrimingPointGrid(myu, Me)
+
+        ' Taken out of the form's own Controls so that the dock container is its only host.
+        Me.Controls.Remove(CadViewport)
+        viewportDockItem = Me.DotNetBarManager1.CreateDockContainerItem(CadViewport, My.Resources.UI_Strings.str_View, Images.mesh_16x16_blue)
+        ' Only the viewport is opened in the document site here; the other dock items are created
+        ' but not opened.
+        DotNetBarManager1.OpenDockContainerDockSite(viewportDockItem, DevComponents.DotNetBar.eDockSide.Document, Nothing)
+
+        longSectionDockItem = Me.DotNetBarManager1.CreateDockContainerItem(longSectionLayoutControl, My.Resources.UI_Strings.str_Long_Section_View, Nothing)
+        planViewDockItem = Me.DotNetBarManager1.CreateDockContainerItem(planViewLayoutControl, My.Resources.UI_Strings.str_Plan_View, Nothing)
+        stopeLayoutTableDockItem = Me.DotNetBarManager1.CreateDockContainerItem(stopeLayoutGrid, My.Resources.UI_Strings.str_Stope_Layout_Table, Nothing)
+
+        holeLayoutDockItem = Me.DotNetBarManager1.CreateDockContainerItem(holeLayoutControl, My.Resources.UI_Strings.str_Hole_Layout_View, Nothing)
+        holeGridDockItem = Me.DotNetBarManager1.CreateDockContainerItem(holeGridControl, My.Resources.UI_Strings.str_Holes2, Nothing)
+        chargeGridDockItem = Me.DotNetBarManager1.CreateDockContainerItem(chargeGrid, My.Resources.UI_Strings.str_Charges2, Nothing)
+        primingPointGridDockItem = Me.DotNetBarManager1.CreateDockContainerItem(primingPointGrid, My.Resources.UI_Strings.str_Priming_Points1, Nothing)
+
+        Me.AllowDrop = True
+        CadViewport.AllowDrop = True
+        ' The three layout views and the viewport share the same drag handlers; the grids do not
+        ' accept drops.
+        AddHandler CadViewport.DragEnter, AddressOf CheckforCivilProject
+        AddHandler CadViewport.DragDrop, AddressOf ProcessCivilProjectData
+
+        holeLayoutControl.AllowDrop = True
+        AddHandler holeLayoutControl.DragEnter, AddressOf CheckforCivilProject
+        AddHandler holeLayoutControl.DragDrop, AddressOf ProcessCivilProjectData
+
+        longSectionLayoutControl.AllowDrop = True
+        AddHandler longSectionLayoutControl.DragEnter, AddressOf CheckforCivilProject
+        AddHandler longSectionLayoutControl.DragDrop, AddressOf ProcessCivilProjectData
+
+        planViewLayoutControl.AllowDrop = True
+        AddHandler planViewLayoutControl.DragEnter, AddressOf CheckforCivilProject
+        AddHandler planViewLayoutControl.DragDrop, AddressOf ProcessCivilProjectData
+
+        InitializeViewCombobox()
+
+        RibbonMinimized = myu.RibbonMinimized
+
+        CadViewport.WorkingPlaneLocked = False
+
+        AddHandler myu.Theme.PlannedHoleOverlaySettings.PropertyChanged, AddressOf OnPlannedHoleOverlaySettingsPropertyChanged
+
+        slotGalleryBuilder = SlotGalleryBuilder2.GetInstance()
+        slotGalleryBuilder.AttachToButtonSpecial(slotPatternButton, ringRibbonChunk.Font)
+
+        ' GetInstance returns a shared builder, so handlers from an earlier load would still be
+        ' attached; removing first keeps exactly one subscription. RemoveHandler with a new
+        ' delegate works because delegates compare equal by target and method.
+        RemoveHandler slotGalleryBuilder.ItemSelected, (New GalleryBuilder2(Of UUBase.Common.Core.SlotPattern).ItemSelectedEventHandler(AddressOf OnSetActiveSlotPattern))
+        RemoveHandler slotGalleryBuilder.ItemNewOrEditInvoked, AddressOf OnItemNewOrEditInvoked
+
+        AddHandler slotGalleryBuilder.ItemSelected, (New GalleryBuilder2(Of UUBase.Common.Core.SlotPattern).ItemSelectedEventHandler(AddressOf OnSetActiveSlotPattern))
+        AddHandler slotGalleryBuilder.ItemNewOrEditInvoked, AddressOf OnItemNewOrEditInvoked
+
+        ringSetReportGallery = New ReportGalleryBuilder2(Report.ReportType.RingSetReport)
+
+        ringSetReportGallery.AttachToButtonSpecial(addRingSetReportButton, ringSetRibbonChunk.Font)
+        AddHandler ringSetReportGallery.ItemSelected, AddressOf On_ReportGallery_ItemSelected
+        AddHandler ringSetReportGallery.ReportNewOrEditInvoked, AddressOf On_ReportNewOrEditInvoked
+
+        blastReportGallery = New ReportGalleryBuilder2(Report.ReportType.BlastReport)
+        blastReportGallery.AttachToButtonSpecial(Blast_AddReportActiveButton, BlastRibbonChunk.Font)
+        AddHandler blastReportGallery.ItemSelected, AddressOf On_ReportGallery_ItemSelected
+        AddHandler blastReportGallery.ReportNewOrEditInvoked, AddressOf On_ReportNewOrEditInvoked
+
+        scenarioReportGallery = New ReportGalleryBuilder2(Report.ReportType.ScenarioReport)
+        scenarioReportGallery.AttachToButtonSpecial(addScenarioReportButton, scenarioRibbonChunk.Font)
+        AddHandler scenarioReportGallery.ItemSelected, AddressOf On_ReportGallery_ItemSelected
+        AddHandler scenarioReportGallery.ReportNewOrEditInvoked, AddressOf On_ReportNewOrEditInvoked
+
+        ' Unlike the other report galleries, this one is not attached to a ribbon button.
+        projectReportGallery = New ReportGalleryBuilder2(Report.ReportType.ProjectReport)
+        AddHandler projectReportGallery.ItemSelected, AddressOf On_ReportGallery_ItemSelected
+        AddHandler projectReportGallery.ReportNewOrEditInvoked, AddressOf On_ReportNewOrEditInvoked
+
+        legendGallery = New GalleryBuilder2(Of UUBase.Common.Core.Legend)(myu.Legends, My.Resources.UI_Strings.str_Legend, My.Resources.UI_Strings.str_calmeZo_Aegis_Legend_Legend_Legend) With {.HeaderText = My.Resources.UI_Strings.str_Legends}
+        legendGallery.AttachToCombo(legendComboBox, LegendComboOptions)
+        AddHandler legendGallery.ItemNewOrEditInvoked, AddressOf OnLegendNewOrEditInvoked
+        AddHandler legendGallery.ItemSelected, AddressOf OnLegendSelected
+
+        ' Both providers list the same Rocks collection of the active repository.
+        activeOreProvider = New ComboBoxProviderManager2(Of UUBase.Common.Core.Rock)(ActiveOreComboBox, myu.ActiveRepository.Rocks)
+        AddHandler activeOreProvider.ItemSelected, AddressOf OnActiveOreSelected
+        activeHostRockProvider = New ComboBoxProviderManager2(Of UUBase.Common.Core.Rock)(ActiveHostRockComboBox, myu.ActiveRepository.Rocks)
+        AddHandler activeHostRockProvider.ItemSelected, AddressOf OnActiveHostRockSelected
+
+        InitializeBackstageView()
+
+        ' The handler is attached before Load, so items loaded from the folder already report
+        ' selections.
+        customViewProvider = New CustomViewProvider2(Path.Combine(ProjectConstants.DefaultRootFolder, "CustomViews"), CustomViewsComboBox)
+        AddHandler customViewProvider.ItemSelected, AddressOf OnCustomViewSelected
+        customViewProvider.Load()
+
+        ' The quality is stored as text; a missing key or a value that is not an integer leaves
+        ' the viewport's current setting. For example, "2" becomes quality value 2.
+        If myu.StringMap.ContainsKey("Graphics/RenderingQuality") Then
+            Dim checkValue As Integer
+            If Integer.TryParse(myu.StringMap("Graphics/RenderingQuality"), checkValue) Then
+                CadViewport.RenderingQuality = CType(checkValue, UU_CAD.CADViewportControl.CADRenderingQuality)
+            End If
+        End If
+
+        ' Each label grows by the same number of pixels its combo box shrinks, so the row keeps
+        ' its total width. For example, in English both labels gain 23 and both combos lose 23.
+        Select Case My.Resources.UI_Strings.Culture.TwoLetterISOLanguageName
+            Case "en"
+                Ribbon1.Height = Ribbon1.Height + 21
+                Label2.Width += 23
+                Label3.Width += 23
+                ActiveOreComboBox.ComboWidth -= 23
+                ActiveHostRockComboBox.ComboWidth -= 23
+
+            Case "zh"
+                Ribbon1.Height = Ribbon1.Height + 5
+                Label2.Width += 25
+                Label3.Width += 25
+                ActiveOreComboBox.ComboWidth -= 25
+                ActiveHostRockComboBox.ComboWidth -= 25
+
+            Case Else
+                ' This is a substring test; with two-letter codes only ru, uk and bg can match.
+                If "ru,uk,bg".Contains(My.Resources.UI_Strings.Culture.TwoLetterISOLanguageName) Then
+
+                    'backstage change
+                    For Each ctrl As Control In Ribbon1.Controls
+                        ' Only RibbonBars that are direct children of a RibbonPanel are visited;
+                        ' deeper nesting is not changed.
+                        Dim panel As RibbonPanel = TryCast(ctrl, RibbonPanel)
+                        If panel IsNot Nothing Then
+                            For Each innerCtrl As Control In panel.Controls
+                                Dim bar As RibbonBar = TryCast(innerCtrl, RibbonBar)
+                                If bar IsNot Nothing Then
+                                    bar.DialogLauncherButton = Images.ribbon_title_for_chinese16
+                                End If
+                            Next
+                        End If
+                    Next
+
+                    Label2.PaddingRight = -5
+                    Label3.PaddingRight = -5
+
+                    With blockModelOpacitySlider
+                        .LabelWidth += 12
+                    End With
+
+                End If
+        End Select
+
+        ' These toggle buttons are set from the theme once at load; later theme changes do not
+        ' update them here.
+        Me.LightTableButton.Checked = myu.Theme.LightTableProperties.ShowLightTableHoles
+        Me.ShowPlannedHoleOverlayButton.Checked = myu.Theme.PlannedHoleOverlaySettings.ShowHoleOverlay
+        Me.DisplayAdjacentRingsButton.Checked = myu.Theme.AdjacentRingSettings.ShowAdjacentRings
+
+        ' The same handler runs on both events, so the ring that is losing focus is invalidated
+        ' before the switch and the new one after it.
+        AddHandler myu.InteractionObject.ActiveRingChanging, AddressOf On_ActiveRingChanging_OrEdit
+        AddHandler myu.InteractionObject.ActiveRingChanged, AddressOf On_ActiveRingChanging_OrEdit
+
+        ' The default project is assigned last, after every binding and handler above is in place.
+        ' Its location is cleared and IsDirty reset so the startup project has no file and does
+        ' not count as modified.
+        myu.ActiveProject = myu.CreateDefaultProject()
+        myu.ActiveProject.Header.Location = String.Empty
+        myu.ActiveProject.IsDirty = False
+    End Sub
+
+    Private Sub On_ActiveRingChanging_OrEdit(ByVal sender As Object)
+        ' Does nothing unless the sender is a ProjectInteractionObject with an active ring.
+        If TypeOf sender Is ProjectInteractionObject AndAlso DirectCast(sender, ProjectInteractionObject).ActiveRingEntity IsNot Nothing Then
+            DirectCast(sender, ProjectInteractionObject).ActiveRingEntity.Invalidated = True
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Helps resolve unhandled exceptions associated with cross-threading.
+    ''' </summary>
+    ''' <param name="message"></param>
+    ''' <remarks></remarks>
+    Private Sub SubInvoker(ByVal message As String)
+        ' Invoke is synchronous: the caller waits until the UI thread has written the message.
+        Me.Invoke(New ai(Sub() WriteActivityMessage(message)))
+    End Sub
+
+    Private Sub PassiveSubInvoker(ByVal sender As Object, ByVal m As SimpleMessageEventArgs)
+        SubInvoker(m.Message)
+    End Sub
+
+    Private Function OptionSiteCall(ByVal sitecall As String) As Boolean
+        ' True only when the folder exists and contains the ALERT file; either one missing gives
+        ' False.
+        Return Directory.Exists(sitecall) AndAlso File.Exists(Path.Combine(sitecall, ALERT))
+    End Function
+
+End Class

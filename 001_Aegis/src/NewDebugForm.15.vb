@@ -1,0 +1,383 @@
+Imports System.ComponentModel
+Imports DevComponents.DotNetBar
+Imports calmeZo.UI.Controls
+Imports calmeZo.UI.Controls.Buttons
+Imports calmeZo.UI.Controls.Dialogs
+Imports calmeZo.UI.Controls.Modules
+Imports SG = Stroma.Grid
+
+
+Partial Public Class NewDebugForm
+    Inherits ChildFormSuperClass
+    Implements INotifyPropertyChanged
+
+#Region "Fields"
+
+    Private qms As System.Drawing.Font
+    Private qmt As System.Drawing.Font
+    Private qnk As UUBase.Licensing.Entities.Milarex.VulcanLicense
+    Private qnm As UUBase.Licensing.Entities.Milarex.VulcanLicenseCheckWorker
+    Private qnn As System.Collections.Generic.Dictionary(Of String, System.Collections.Generic.List(Of DevComponents.DotNetBar.BaseItem))
+    Private qno As Boolean
+
+#End Region
+
+    Private Sub qtx(sender As Object, e As EventArgs)
+        If qnk Is Nothing Then
+            qts("")
+            Return
+        End If
+
+        If Not qnk.IsSystemValid() Then
+            qts("Invalid Flexlm")
+            Return
+        End If
+
+        ' While a worker exists, a further call only requests cancellation and starts nothing. qnm
+        ' is not cleared in this method, so every later call only cancels until qnm is set back to
+        ' Nothing.
+        If qnm IsNot Nothing Then
+            qnm.CancelAsync()
+            Return
+        End If
+
+        qnm = New UUBase.Licensing.Entities.Milarex.VulcanLicenseCheckWorker(qnk)
+
+        ' Progress reporting and both handlers are set up before RunWorkerAsync, so no progress or
+        ' completion event is missed.
+        qnm.WorkerReportsProgress = True
+        AddHandler qnm.ProgressChanged, AddressOf quv
+        AddHandler qnm.RunWorkerCompleted, AddressOf quw
+        qts("Checker initialization")
+        ' 5000 is passed to the worker as its start argument.
+        qnm.RunWorkerAsync(5000)
+    End Sub
+
+    Private Sub qty(form As Form)
+        ' if docking is enabled, dock the form inside the preview panel,
+        ' otherwise show the form as standalone window
+        AddHandler form.FormClosing, AddressOf qup
+
+        ' The handler is attached before either branch, so docked and standalone forms both report
+        ' closing through qup.
+        If AutoDockForms Then
+            ' A Form must stop being top-level before it can be added to another control's
+            ' Controls collection. Otherwise Add throws ArgumentException.
+            form.TopLevel = False
+            ' A non-top-level form is not shown by Show, so it is made visible explicitly. It is
+            ' placed at the panel's top-left corner.
+            form.Visible = True
+            form.Location = New Point(0, 0)
+            panel_preview.Controls.Add(form)
+            Return
+        End If
+
+        form.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Recursive routine to uncheck particular button across all sub-items
+    ''' </summary>
+    ''' <param name="button"></param>
+    Private Sub qtz(button As DevComponents.DotNetBar.ButtonItem)
+        Dim item As ButtonItem = Nothing
+
+        ' With an empty panel nothing is unchecked and docked previews are left open.
+        If item_panel_debug.Items.Count <> 0 Then
+            For Each obj As Object In item_panel_debug.Items
+                item = TryCast(obj, ButtonItem)
+                If item IsNot Nothing Then
+                    qua(item, button)
+                End If
+            Next
+            ' Unless qno is set, unchecking also closes every form docked in the preview panel.
+            If Not qno Then
+                qub()
+            End If
+        End If
+    End Sub
+
+
+    ''' <summary>
+    ''' Recursively uncheck items
+    ''' </summary>
+    ''' <param name="button"></param>
+    Private Sub qua(item As ButtonItem, button As ButtonItem)
+        Dim subItem As ButtonItem = Nothing
+
+        ' but don't touch the given button itself
+        If item IsNot button Then
+            item.Checked = False
+        End If
+
+        ' in any case uncheck sub-items
+        If item.SubItems.Count > 0 Then
+            For Each obj As Object In item.SubItems
+                subItem = TryCast(obj, ButtonItem)
+                If subItem IsNot Nothing Then
+                    qua(subItem, button)
+                End If
+            Next
+        End If
+    End Sub
+
+    Private Sub qub()
+        Dim previewForm As Form = Nothing
+
+        For Each obj As Object In panel_preview.Controls
+            previewForm = TryCast(obj, Form)
+            If previewForm IsNot Nothing Then
+                previewForm.Close()
+            End If
+        Next
+    End Sub
+
+
+    Private Function quc(text As String, handler As ButtonActionHandler, Optional autoCheck As Boolean = True) As ButtonItem
+
+        ' The format receives an empty string as {0} and the caption as {1}. The raw text is kept
+        ' as the item's second constructor argument.
+        Dim item As New DevComponents.DotNetBar.ButtonItem(String.Format(My.Resources.UI_Strings.str_MenuItem_StringFormat, "", text), text)
+        If autoCheck Then
+            item.AutoCheckOnClick = True
+        Else
+            item.AutoCheckOnClick = False
+        End If
+        ' The delegate is wrapped through Invoke, so the handler must take the (sender, e) pair of
+        ' an EventHandler.
+        AddHandler item.Click, New System.EventHandler(AddressOf handler.Invoke)
+        item.Checked = False
+        Return item
+
+    End Function
+
+    Private Function qud(text As String) As DevComponents.DotNetBar.ButtonItem
+
+        Dim item As New DevComponents.DotNetBar.ButtonItem(String.Format(My.Resources.UI_Strings.str_MenuItem_StringFormat, "", text), text)
+        item.AutoExpandOnClick = True
+        item.Checked = False
+        Return item
+
+    End Function
+
+    Private Sub que(ByRef parent As ButtonItem, text As String, handler As ButtonActionHandler, Optional autoCheck As Boolean = True)
+        ' add submenu items
+        parent.SubItems.Add(quc(text, handler, autoCheck))
+    End Sub
+
+
+    ''' <summary>
+    ''' Adds a group header
+    ''' </summary>
+    ''' <param name="parent"></param>
+    ''' <param name="text"></param>
+    ''' <remarks>Do not add level-0 headers by this method! They already exists</remarks>
+    Private Sub que(parent As DevComponents.DotNetBar.ButtonItem, text As String)
+        ' add group header
+        Dim header As DevComponents.DotNetBar.LabelItem
+
+        header = New DevComponents.DotNetBar.LabelItem(String.Format(My.Resources.UI_Strings.str_MenuItem_StringFormat, "", text), text)
+        ' Nested group labels use qmt. Top-level group labels built in qug use qms instead.
+        header.Font = qmt
+        header.BackColor = Color.LightGray
+        parent.SubItems.Add(header)
+    End Sub
+
+
+    ''' <summary>
+    ''' Clear the control 
+    ''' </summary>
+    Private Sub quf()
+        ' show the docked form as standalone window again
+        If panel_preview.Controls.Count > 0 AndAlso TypeOf panel_preview.Controls.Item(0) Is Form Then
+            Dim previewForm As Form = CType(panel_preview.Controls.Item(0), Form)
+            panel_preview.Controls.Clear()
+            ' TopLevel is set back to True before Show, because a non-top-level form would not
+            ' open as its own window. Location (0, 0) now means the screen's top-left corner.
+            previewForm.TopLevel = True
+            previewForm.Location = New Point(0, 0)
+            previewForm.Show()
+        End If
+    End Sub
+
+
+    Private Sub qug(group As String, button As ButtonItem)
+        ' The first button of a group creates its list with the header label at index 0, so the
+        ' header always precedes the buttons. Later buttons are appended in call order, and
+        ' duplicates are not checked. qnn must exist before the first call.
+        If qnn.ContainsKey(group) Then
+            qnn(group).Add(button)
+        Else
+            ' need initial creation
+            Dim items As New List(Of DevComponents.DotNetBar.BaseItem)
+            Dim header As DevComponents.DotNetBar.LabelItem
+            header = New DevComponents.DotNetBar.LabelItem(String.Format(My.Resources.UI_Strings.str_MenuItem_StringFormat, "", group), group)
+            header.Font = qms
+            items.Add(header)
+            items.Add(button)
+            qnn.Add(group, items)
+        End If
+    End Sub
+
+    Private Sub quh()
+
+        For Each pair As System.Collections.Generic.KeyValuePair(Of String, System.Collections.Generic.List(Of DevComponents.DotNetBar.BaseItem)) In qnn
+
+            ' Each group's list is added header first, then its buttons. The panel is not cleared
+            ' here, so every call adds all groups again.
+            item_panel_debug.Items.AddRange(pair.Value.ToArray)
+        Next
+    End Sub
+
+    Private Sub qui()
+        ' group header
+        Dim header As DevComponents.DotNetBar.ButtonItem = qud("")
+        ' autoCheck is False, so these test buttons do not stay checked after a click.
+        que(header, "DrawingsImportExport", AddressOf quj, False)
+        que(header, "Compile", AddressOf quk, False)
+        que(header, "Test", AddressOf qul, False)
+        que(header, "Validate", AddressOf qum, False)
+        que(header, "Solid Generator", AddressOf qun, False)
+        ' The submenu button has empty text. It is shown under the "Drawings" label that qug
+        ' creates.
+        qug("Drawings", header)
+    End Sub
+
+    Private Sub quj(sender As Object, e As EventArgs)
+        Dim text As String, caption As String
+
+        text = ""
+        caption = ""
+
+        calmeZo.UI.Controls.Dialogs.CustomMessageBox.Show(
+            Me,
+            text,
+            caption,
+            MessageType.Information,
+            Nothing, Nothing, Nothing, Nothing, False,
+            FormStartPosition.CenterParent
+        )
+    End Sub
+
+    Private Sub quk(sender As Object, e As EventArgs)
+        Dim openLocationAction As Func(Of CustomActionResult)
+        Dim saveAsAction As Func(Of CustomActionResult)
+        Dim defaultAction As Func(Of CustomActionResult)
+        Dim buttons As List(Of calmeZo.UI.Controls.Buttons.CustomButtonDefinition)
+        Dim text As String
+        Dim message As String
+
+        openLocationAction = AddressOf qux
+        saveAsAction = AddressOf quy
+        defaultAction = AddressOf qye
+
+        buttons = New List(Of calmeZo.UI.Controls.Buttons.CustomButtonDefinition)
+        buttons.Add(New CustomButtonDefinition(
+            My.Resources.UI_Strings.str_Save_As,
+            saveAsAction))
+        ' дополнительная опция для открытия расположения папки для отладки
+        buttons.Add(New CustomButtonDefinition(
+            My.Resources.UI_Strings.str_Open_File_Location1,
+            openLocationAction))
+        ' This Cancel entry has no action attached.
+        buttons.Add(New CustomButtonDefinition(
+            calmeZo.GlobalResources.Localizable.Dialogs.str_Cancel, Nothing))
+        text = ""
+
+        ' Environment.NewLine is supplied as {0}, so the resource string controls where line
+        ' breaks fall.
+        message = String.Format(
+            My.Resources.UI_Strings.str_debug_scripter_verifier_dialog_questions,
+            Environment.NewLine
+        )
+        CustomMessageBox.Show(
+            Me,
+            text,
+            message,
+            MessageType.None,
+            buttons,
+            defaultAction,
+            Nothing,
+            buttons(1),
+            True,
+            FormStartPosition.CenterParent
+        )
+    End Sub
+
+    Private Sub qul(sender As Object, e As EventArgs)
+        Dim okAction As Func(Of CustomActionResult)
+        Dim cancelAction As Func(Of CustomActionResult)
+        Dim okButton As CustomButtonDefinition
+        Dim cancelButton As CustomButtonDefinition
+        Dim openButton As CustomButtonDefinition
+
+        okAction = AddressOf qyf
+        cancelAction = AddressOf qyg
+        okButton = New CustomButtonDefinition(
+            My.Resources.UI_Strings.str_OK, okAction)
+        cancelButton = New CustomButtonDefinition(
+            calmeZo.GlobalResources.Localizable.Dialogs.str_Cancel, cancelAction)
+        ' This button has no action attached.
+        openButton = New CustomButtonDefinition(
+            My.Resources.UI_Strings.str_open_ssl_opened_textfile,
+            Nothing)
+
+        Dim msg As String = ""
+        Dim title As String = My.Resources.UI_Strings.str_debug_scripter_verifier_title
+        CustomMessageBox.Show(
+            Me,
+            msg,
+            title,
+            MessageType.Question,
+            New CustomButtonDefinition() {okButton, openButton, cancelButton},
+            Nothing,
+            cancelButton,
+            okButton,
+            False,
+            FormStartPosition.CenterParent
+        )
+    End Sub
+
+    Private Sub qum(sender As Object, e As EventArgs)
+        ' ask if we can close current test object
+        ' close object only if unsafed changes will be ignored
+        Dim result As calmeZo.UI.Controls.Dialogs.CustomActionResult
+
+        result = CustomMessageBox.ShowDiscardChangesDialog(
+            ParentForm,
+            "Test the compiled output?"
+        )
+
+        ' Results other than OK, Yes and No show nothing.
+        If result.Result = ButtonPressed.OK Then
+            MessageBox.Show("Nothing done then")
+        ElseIf result.Result = ButtonPressed.Yes Then
+            MessageBox.Show("Reload required ")
+        ElseIf result.Result = ButtonPressed.No Then
+            MessageBox.Show("Nothing done")
+        End If
+    End Sub
+
+    Private Sub qun(sender As Object, e As EventArgs)
+        Dim result As calmeZo.UI.Controls.Dialogs.CustomActionResult
+
+        ' close last file
+        result = CustomMessageBox.ShowSaveChangesDialog(ParentForm, "Test the compiled output?", "Close active file")
+        ' Any result not listed below shows nothing.
+        If result.Result = ButtonPressed.Cancel Then
+            MessageBox.Show("")
+        ElseIf result.Result = ButtonPressed.Retry Then
+            MessageBox.Show("")
+        ElseIf result.Result = ButtonPressed.Yes Then
+            MessageBox.Show("Reload required ")
+        ElseIf result.Result = ButtonPressed.No Then
+            MessageBox.Show("Nothing done")
+        End If
+    End Sub
+
+    Private Sub quo(sender As Object, e As EventArgs)
+        Me.Close()
+    End Sub
+
+
+End Class

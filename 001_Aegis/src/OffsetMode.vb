@@ -1,0 +1,16 @@
+Public Class OffsetMode
+
+    Private Sub OKButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles OKButton.Click
+        ' Only the true-offset box is read; unchecked means the default display.
+        _global.Theme.UseTrueOffset = Me.TrueOffsetCheckBox.Checked
+        Me.DialogResult = DialogResult.OK
+        Me.Close()
+    End Sub
+
+
+    Private Sub CancellationButton_Click(sender As Object, e As EventArgs) Handles CancellationButton.Click
+        Me.DialogResult = DialogResult.Cancel
+        Me.Close()
+    End Sub
+
+End Class

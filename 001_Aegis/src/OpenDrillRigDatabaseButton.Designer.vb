@@ -1,0 +1,9 @@
+Partial Public Class OpenDrillRigDatabaseButton
+    Inherits DevComponents.DotNetBar.ButtonX
+
+    Private Sub InitializeComponent()
+        SuspendLayout()
+        ResumeLayout(False)
+    End Sub
+
+End Class

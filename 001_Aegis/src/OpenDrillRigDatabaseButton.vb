@@ -1,0 +1,97 @@
+Imports System.ComponentModel
+
+''' <summary>
+''' Icon-only button that keeps its appearance settings out of the designer code of forms that host
+''' it.
+''' </summary>
+Public Class OpenDrillRigDatabaseButton
+
+    ''' <summary>
+    ''' Shadows hides the base member only when the button is accessed as this type; a ButtonX
+    ''' reference still reaches the base property directly.
+    ''' </summary>
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
+    Public Shadows Property Shape As DevComponents.DotNetBar.ShapeDescriptor
+        Get
+            Return MyBase.Shape
+        End Get
+        Set(value As DevComponents.DotNetBar.ShapeDescriptor)
+            MyBase.Shape = value
+        End Set
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
+    Public Shadows Property Style As DevComponents.DotNetBar.eDotNetBarStyle
+        Get
+            Return MyBase.Style
+        End Get
+        Set(value As DevComponents.DotNetBar.eDotNetBarStyle)
+            MyBase.Style = value
+        End Set
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
+    Public Shadows Property ImagePosition As DevComponents.DotNetBar.eImagePosition
+        Get
+            Return MyBase.ImagePosition
+        End Get
+        Set(value As DevComponents.DotNetBar.eImagePosition)
+            MyBase.ImagePosition = value
+        End Set
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
+    Public Shadows Property ColorTable As DevComponents.DotNetBar.eButtonColor
+        Get
+            Return MyBase.ColorTable
+        End Get
+        Set(value As DevComponents.DotNetBar.eButtonColor)
+            MyBase.ColorTable = value
+        End Set
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
+    Public Shadows Property AccessibleRole As Windows.Forms.AccessibleRole
+        Get
+            Return MyBase.AccessibleRole
+        End Get
+        Set(value As Windows.Forms.AccessibleRole)
+            MyBase.AccessibleRole = value
+        End Set
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
+    Public Overrides Property Text As String
+        Get
+            Return String.Empty
+        End Get
+        Set(value As String)
+            ' The base setter runs only for a changed value, so repeated identical assignments do
+            ' nothing.
+            If Not String.Equals(MyBase.Text, value) Then
+                MyBase.Text = value
+            End If
+        End Set
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
+    Public Shadows Property Image As Image
+        Get
+            Return MyBase.Image
+        End Get
+        Set(value As Image)
+            MyBase.Image = value
+        End Set
+    End Property
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
+    Public Overrides Property Tooltip() As String
+        Get
+            Return MyBase.Tooltip
+        End Get
+        Set(value As String)
+            MyBase.Tooltip = value
+        End Set
+    End Property
+
+End Class

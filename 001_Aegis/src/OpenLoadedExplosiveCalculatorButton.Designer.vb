@@ -1,0 +1,11 @@
+Partial Class OpenLoadedExplosiveCalculatorButton
+
+    Private Sub InitializeComponent()
+        Me.SuspendLayout()
+        '
+        'OpenLoadedExplosiveCalculatorButton
+        '
+        Me.ResumeLayout(False)
+
+    End Sub
+End Class

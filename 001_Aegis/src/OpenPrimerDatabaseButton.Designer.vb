@@ -1,0 +1,9 @@
+Partial Class OpenPrimerDatabaseButton
+    Inherits DevComponents.DotNetBar.ButtonX
+
+    Private Sub InitializeComponent()
+        SuspendLayout()
+        ResumeLayout(False)
+    End Sub
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class OriginGridSettingsForm
+    Inherits ChildFormSuperClass
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class PivotNameFormatGrid
+    Inherits SettingsGrid
+
+End Class

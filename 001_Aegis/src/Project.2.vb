@@ -1,0 +1,274 @@
+Option Strict On
+Option Explicit On
+
+Imports Aegis.Extensions
+Imports Aegis.IO
+Imports Aegis.IO.MinovareExport
+Imports Aegis.OpenHoleStope
+Imports Aegis.PointCloud
+Imports Aegis.ProjectTree.ContextMenuOperation
+Imports Aegis.ProjectTree.NodeClass
+Imports Aegis.Services
+Imports Aegis.TriangularMeshBase
+Imports Aegis.Utilities
+Imports Aegis.UtilityWrapper
+Imports Aegis.WireframeBase.IO
+Imports AegisMesh
+Imports calmeZo.Foundation
+Imports Lansaren.Api.v4_0.Schema.profile
+Imports Lansaren.Api.v4_0.Schema.project
+Imports Lansaren.Data.profile
+Imports Lansaren.Data.project
+Imports Lansaren.Data.scenario
+Imports Stroma.Grid
+Imports ProjectTree
+Imports ProjectTree.NodeClass
+Imports System.ComponentModel
+Imports System.IO.Compression
+Imports System.Management
+Imports System.Windows.Forms.DataVisualization.Charting
+Imports System.Xml.Linq
+Imports UU_CAD
+Imports UU_IO
+Imports UUBase
+Imports UUBase.Common.DataStructures
+Imports Lansaren.Data.settings
+Imports calmeZo.Aegis.UI.Common.ProjectInterface
+
+Partial Public Class Project
+    Implements INotifyPropertyChanged
+    Implements ICloneable
+    Implements IDisposable
+    Implements Aegis.UIInterfaces.IBinaryReportsCollection
+
+    Private wireframesExpanded As Boolean
+    Private volumeMeshesExpanded As Boolean
+    Private outlineMeshesExpanded As Boolean
+    Private voidMeshesExpanded As Boolean
+    Private planesExpanded As Boolean
+    Private pointAssetsExpanded As Boolean
+    Private polylinesExpanded As Boolean
+    Private scenarioNodesExpanded As Dictionary(Of String, Boolean)
+    Private wireframesNode As WireframeCollectionNode
+    Private planesNode As PlaneCollectionNode
+    Private pointAssetsNode As PointAssetCollectionNode
+    Private polylinesNode As PolylineCollectionNode
+    Private volumeMeshesNode As MeshCollectionTreeNode
+    Private outlineMeshesNode As MeshCollectionTreeNode
+    Private voidMeshesNode As MeshCollectionTreeNode
+    Private meshGroupsExpanded As Dictionary(Of Tuple(Of MeshType, String), Boolean)
+    Private planeGroupsExpanded As Dictionary(Of String, Boolean)
+    Private pointAssetGroupsExpanded As Dictionary(Of String, Boolean)
+    Private pathGroupsExpanded As Dictionary(Of String, Boolean)
+    Private selectedMeshGroup As Tuple(Of MeshType, String)
+    Private cadEntities As ObservableCollectionWithElementPropertyChanged(Of CADEntity)
+    Private treeRoot As ProjectTreeRoot
+    Private mActiveScenario As Scenario
+    Private mScenarios As ObservableCollectionWithElementPropertyChanged(Of Scenario)
+    Private mComparisons As ObservableCollectionWithElementPropertyChanged(Of Comparison)
+
+    Private Sub OnScenariosCollectionChanged(sender As Object, e As Specialized.NotifyCollectionChangedEventArgs)
+        If e.OldItems IsNot Nothing Then
+            Dim list As New List(Of Comparison)()
+            For Each removedScenario As Scenario In e.OldItems
+                ' Unhooked so later edits to a removed scenario's ring sets no longer trigger
+                ' reference-line updates or tree rebuilds on this project. This mirrors the
+                ' AddHandler calls for added scenarios.
+                RemoveHandler removedScenario.RingSets.ElementPropertyChanged, AddressOf OnRingSetElementPropertyChanged
+                RemoveHandler removedScenario.RingSets.CollectionChanged, AddressOf OnRingSetsCollectionChanged
+                If removedScenario Is mActiveScenario Then
+                    For Each remainingScenario As Scenario In mScenarios
+                        ' Skips scenarios listed in OldItems, so the new active scenario is
+                        ' never one that is going away in the same change.
+                        If Not e.OldItems.Contains(remainingScenario) Then
+                            ' The first scenario in collection order that is not itself being
+                            ' removed becomes active. If every scenario is being removed,
+                            ' ActiveScenario is not changed here.
+                            Me.ActiveScenario = remainingScenario
+                            Exit For
+                        End If
+                    Next
+                End If
+
+                removedScenario.Project = Nothing
+                For Each removedRingSet As RingSet In removedScenario.RingSets
+                    For Each entity As RingEntity In removedRingSet.RingEntities
+                        ' Undoes the cadEntities.Add done when the scenario was added, so its
+                        ' ring entities leave the CAD entity list.
+                        cadEntities.Remove(entity)
+                    Next
+
+                    If removedRingSet.ReferenceLine IsNot Nothing Then
+                        RemoveLineFromCadRingSetReferenceLinePaths(Me, removedRingSet.ReferenceLine)
+                    End If
+                Next
+
+                Dim foundNode As ScenarioNode = Nothing
+                If treeRoot IsNot Nothing Then
+                    For Each treeNode As AbstractProjectTreeNode In treeRoot.Children
+                        Dim candidateNode As ScenarioNode = TryCast(treeNode, ScenarioNode)
+                        If candidateNode IsNot Nothing AndAlso candidateNode.Scenario Is removedScenario Then
+                            foundNode = candidateNode
+                            Exit For
+                        End If
+                    Next
+
+                    If foundNode IsNot Nothing Then
+                        treeRoot.remove(foundNode)
+                    End If
+                End If
+
+                ' Only the first blast on each side decides which scenario a comparison
+                ' belongs to.
+                For Each existingComparison As Comparison In mComparisons
+                    If existingComparison.LeftBlasts(0).Scenario Is removedScenario Then list.Add(existingComparison)
+                    If existingComparison.RightBlasts(0).Scenario Is removedScenario Then list.Add(existingComparison)
+                Next
+            Next
+
+            ' Stale comparisons are collected first and removed afterwards, because removing
+            ' from mComparisons while enumerating it would throw.
+            For Each staleComparison As Comparison In list
+                mComparisons.Remove(staleComparison)
+            Next
+        End If
+
+        If e.NewItems IsNot Nothing Then
+            For Each addedScenario As Scenario In e.NewItems
+                addedScenario.Project = Me
+                AddHandler addedScenario.RingSets.ElementPropertyChanged, AddressOf OnRingSetElementPropertyChanged
+                AddHandler addedScenario.RingSets.CollectionChanged, AddressOf OnRingSetsCollectionChanged
+                For Each addedRingSet As RingSet In addedScenario.RingSets
+                    For Each entity As RingEntity In addedRingSet.RingEntities
+                        cadEntities.Add(entity)
+                    Next
+
+                    If addedRingSet.ReferenceLine IsNot Nothing AndAlso Not Me.ContainsPolyline(addedRingSet.ReferenceLine) Then
+                        Dim line As AegisPath = addedRingSet.ReferenceLine
+                        Me.CADRingSetReferenceLinePaths.Add(addedRingSet.ReferenceLine)
+                    End If
+                Next
+
+                ' The tree is rebuilt only if one already exists. With no tree, adding
+                ' scenarios only updates the project's lists.
+                If treeRoot IsNot Nothing Then
+                    treeRoot = Nothing
+                    UpdateRingSetReferenceLinePaths()
+                    RebuildProjectTree()
+                End If
+            Next
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Only removed ring sets are handled here. Their reference lines are taken out of the CAD
+    ''' path list.
+    ''' </summary>
+    Private Sub OnRingSetsCollectionChanged(sender As Object, e As Specialized.NotifyCollectionChangedEventArgs)
+        If e.OldItems IsNot Nothing Then
+            For Each item As RingSet In e.OldItems
+                If item.ReferenceLine Is Nothing Then Continue For
+                RemoveLineFromCadRingSetReferenceLinePaths(Me, item.ReferenceLine)
+            Next
+        End If
+    End Sub
+
+    Private Sub OnRingSetElementPropertyChanged(sender As Object, e As PropertyChangedEventArgs)
+        Dim propertyName = e.PropertyName
+        ' Only one property name triggers a refresh. Other ring set property changes are
+        ' ignored.
+        If propertyName <> Global.k.agb.awqd(28692) Then Return
+        UpdateRingSetReferenceLinePaths()
+        RebuildProjectTree()
+    End Sub
+
+    Private Sub UpdateRingSetReferenceLinePaths()
+        ' Removing from the end keeps the remaining indices valid while the list is emptied
+        ' one item at a time.
+        For i As Integer = CADRingSetReferenceLinePaths.Count - 1 To 0 Step -1
+            CADRingSetReferenceLinePaths.RemoveAt(i)
+        Next
+
+        If Scenarios IsNot Nothing AndAlso Scenarios.Count > 0 Then
+            For Each currentScenario As Scenario In Scenarios
+                If currentScenario.RingSets Is Nothing OrElse currentScenario.RingSets.Count = 0 Then Continue For
+                For Each item As RingSet In currentScenario.RingSets
+                    If item.ReferenceLine Is Nothing Then Continue For
+                    ' Lines that ContainsPolyline already reports for this project are not
+                    ' added again.
+                    If Not Me.ContainsPolyline(item.ReferenceLine) Then CADRingSetReferenceLinePaths.Add(item.ReferenceLine)
+                Next
+            Next
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Records expanded and selected state from the current tree so a rebuilt tree can restore
+    ''' it. Does nothing when no tree exists.
+    ''' </summary>
+    Private Sub SaveProjectTreeState()
+        If treeRoot Is Nothing Then Return
+        For Each scenarioTreeNode In treeRoot.Children.OfType(Of ScenarioTreeNode)
+            ' scenarioNodesExpanded must already exist. It is merged, not recreated, so
+            ' scenarios missing from the current tree keep their last recorded state.
+            If scenarioNodesExpanded.ContainsKey(scenarioTreeNode.Id) Then
+                scenarioNodesExpanded(scenarioTreeNode.Id) = scenarioTreeNode.Expanded
+            Else
+                scenarioNodesExpanded.Add(scenarioTreeNode.Id, scenarioTreeNode.Expanded)
+            End If
+        Next
+
+        ' Group dictionaries are recreated on every save, so groups no longer in the tree are
+        ' forgotten.
+        meshGroupsExpanded = New Dictionary(Of Tuple(Of MeshType, String), Boolean)()
+        pathGroupsExpanded = New Dictionary(Of String, Boolean)()
+        planeGroupsExpanded = New Dictionary(Of String, Boolean)()
+        pointAssetGroupsExpanded = New Dictionary(Of String, Boolean)()
+        selectedMeshGroup = Nothing
+        For Each item As AbstractProjectTreeNode In treeRoot.FlatChildren()
+            Dim meshGroupNode = TryCast(item, MeshGroupCollectionTreeNode)
+            If meshGroupNode IsNot Nothing Then
+                Dim nodeMeshType As MeshType
+                Select Case meshGroupNode.MeshType
+                    Case MeshProjectTreeNode.MeshTypeValues.Volume
+                        ' Volume groups are stored under MeshType.Contact. This must match the
+                        ' lookup used when the tree is rebuilt.
+                        nodeMeshType = MeshType.Contact
+                    Case MeshProjectTreeNode.MeshTypeValues.Outline
+                        nodeMeshType = MeshType.StopeOutline
+                    Case MeshProjectTreeNode.MeshTypeValues.Void
+                        nodeMeshType = MeshType.Void
+                    Case MeshProjectTreeNode.MeshTypeValues.Unspecified
+                        nodeMeshType = MeshType.Unspecified
+                End Select
+
+                If meshGroupNode.Selected Then selectedMeshGroup = New Tuple(Of MeshType, String)(nodeMeshType, meshGroupNode.Id)
+                Dim meshGroupKey = New Tuple(Of MeshType, String)(nodeMeshType, DirectCast(item, MeshGroupCollectionTreeNode).Id)
+                ' For a repeated mesh group key, or a repeated path group Id, the first node's
+                ' state is kept.
+                If Not meshGroupsExpanded.ContainsKey(meshGroupKey) Then meshGroupsExpanded.Add(meshGroupKey, DirectCast(item, MeshGroupCollectionTreeNode).Expanded)
+            End If
+
+            Dim pathGroupNode = TryCast(item, PathGroupCollectionTreeNode)
+            If pathGroupNode IsNot Nothing AndAlso pathGroupsExpanded IsNot Nothing AndAlso Not pathGroupsExpanded.ContainsKey(pathGroupNode.Id) Then pathGroupsExpanded.Add(pathGroupNode.Id, DirectCast(item, PathGroupCollectionTreeNode).Expanded)
+            Dim planeGroupNode = TryCast(item, PlaneGroupCollectionTreeNode)
+            ' Plane group Ids must be unique in the tree, because Add throws on a repeated
+            ' key.
+            If planeGroupNode IsNot Nothing AndAlso planeGroupsExpanded IsNot Nothing Then planeGroupsExpanded.Add(planeGroupNode.Id, DirectCast(item, PlaneGroupCollectionTreeNode).Expanded)
+            Dim pointAssetGroupNode = TryCast(item, PointAssetGroupCollectionTreeNode)
+            ' The indexer overwrites, so a repeated point asset group Id keeps the last node's
+            ' state.
+            If pointAssetGroupNode IsNot Nothing AndAlso pointAssetGroupsExpanded IsNot Nothing Then pointAssetGroupsExpanded(pointAssetGroupNode.Id) = DirectCast(item, PointAssetGroupCollectionTreeNode).Expanded
+        Next
+
+        ' The top-level collection nodes must all be set whenever treeRoot is set, since they
+        ' are read without null checks.
+        wireframesExpanded = wireframesNode.Expanded
+        volumeMeshesExpanded = volumeMeshesNode.Expanded
+        outlineMeshesExpanded = outlineMeshesNode.Expanded
+        voidMeshesExpanded = voidMeshesNode.Expanded
+        planesExpanded = planesNode.Expanded
+        polylinesExpanded = polylinesNode.Expanded
+        pointAssetsExpanded = pointAssetsNode.Expanded
+    End Sub
+End Class

@@ -1,0 +1,49 @@
+Partial Class ReflectionCalculatorView
+    Inherits Aegis.ControlledControl
+
+    Friend WithEvents btn_open_rock As Aegis.OpenRockDatabaseButton
+    Friend WithEvents lbl_error_sts As DevComponents.DotNetBar.LabelX
+    Friend WithEvents Label2 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents Label18 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_static_tensile_strength As Aegis.StaticTensileStrengthInput
+    Friend WithEvents lbl_heading_rock_parameters As DevComponents.DotNetBar.LabelX
+    Friend WithEvents panel_other_explosive_parameters As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents Label10 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_thermo_chemical_energy As CalteNor.DoubleUnitInput3
+    Friend WithEvents Label6 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents Label8 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_detonation_velocity As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX37 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_explosive_density As CalteNor.DoubleUnitInput3
+    Friend WithEvents dui_ideal_vod As CalteNor.DoubleUnitInput3
+    Friend WithEvents panel_explosive_parameters As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents btn_open_explosive As Aegis.OpenExplosiveDatabaseButton
+    Friend WithEvents dui_charge_diameter As CalteNor.DoubleUnitInput3
+    Friend WithEvents Label12 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents Label5 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_heading_explosive_parameters As DevComponents.DotNetBar.LabelX
+    Friend WithEvents panel_hole_diameter As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents lbl_error_hole_diameter As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_hole_diameter As CalteNor.DoubleUnitInput3
+    Friend WithEvents lbl_hole_diameter As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_heading_current_pattern As DevComponents.DotNetBar.LabelX
+    Friend WithEvents panel_info As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents panel_title As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents lbl_show_details As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_title As DevComponents.DotNetBar.LabelX
+    Friend WithEvents DoubleLogChartControl1 As Aegis.DoubleLogChartControl
+    Friend WithEvents panel_unit_charge As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents dui_unit_charge_energy As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX1 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX2 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_time_to_free_face As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX13 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX15 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_unit_charge_weight As CalteNor.DoubleUnitInput3
+    Friend WithEvents dui_unit_charge_length As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX16 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_unit_charge_volume As CalteNor.DoubleUnitInput3
+    Friend WithEvents lbl_heading_unit_charge As DevComponents.DotNetBar.LabelX
+    Friend WithEvents panel_calculated_presure_values As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents Label17 As DevComponents.DotNetBar.LabelX
+End Class

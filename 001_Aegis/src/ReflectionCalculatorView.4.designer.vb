@@ -1,0 +1,50 @@
+Partial Class ReflectionCalculatorView
+    Inherits ControlledControl
+
+    Friend WithEvents dui_thermochemical_pressure As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX17 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_explosive_detonation_pressure As CalteNor.DoubleUnitInput3
+    Friend WithEvents lbl_heading_pressure As DevComponents.DotNetBar.LabelX
+    Friend WithEvents ScalingCombo As CalteNor.AegisComboBox
+    Friend WithEvents PanelEx2 As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents lbl_sb_error As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_pattern_sb_ratio As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX12 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_pattern_spacing As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX14 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_pattern_burden As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX18 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_stress_at_borehole_wall As CalteNor.DoubleUnitInput3
+    Friend WithEvents cbo_explosive As ExplosiveComboBox
+    Friend WithEvents cbo_rock As RockComboBox
+    Friend WithEvents LabelX7 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_internal_surface_area As CalteNor.DoubleUnitInput3
+    Friend WithEvents dui_impulse_force As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX8 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_error_explosive As DevComponents.DotNetBar.LabelX
+    Friend WithEvents PanelEx3 As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents PanelEx4 As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents lbl_error_rock As DevComponents.DotNetBar.LabelX
+    Friend WithEvents SuperTooltip1 As DevComponents.DotNetBar.SuperTooltip
+    Friend WithEvents btn_copy As SmallCopyMenuButtonItem
+    Friend WithEvents dui_csbtsb As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX21 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents btn_request_attenuation_values As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents lbl_csb_to_tsb_error As DevComponents.DotNetBar.LabelX
+    Friend WithEvents PanelEx6 As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents LabelX23 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_ff_to_dts As CalteNor.DoubleUnitInput3
+    Friend WithEvents lbl_distance_dts_intercept As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_ppv_borehole_wall As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX27 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents SuperTabControl1 As DevComponents.DotNetBar.SuperTabControl
+    Friend WithEvents SuperTabControlPanel2 As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents tab_chart_by_variance As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents SuperTabControlPanel1 As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents tab_results As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents ExpandablePanel1 As DevComponents.DotNetBar.ExpandablePanel
+    Friend WithEvents PanelEx7 As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents ExpandablePanel2 As DevComponents.DotNetBar.ExpandablePanel
+    Friend WithEvents PanelEx5 As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents LabelX26 As DevComponents.DotNetBar.LabelX
+End Class

@@ -1,0 +1,55 @@
+Partial Class ReflectionCalculatorView
+    Inherits ControlledControl
+
+    Friend WithEvents LabelX25 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_ppv_dts As CalteNor.DoubleUnitInput3
+    Friend WithEvents dui_ppv_scs As CalteNor.DoubleUnitInput3
+    Friend WithEvents dui_ppv_dcs As CalteNor.DoubleUnitInput3
+    Friend WithEvents dui_ppv_sts As CalteNor.DoubleUnitInput3
+    Friend WithEvents dui_expected_ppv_free_face As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX24 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_no_intersect_free_face_dcs As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_no_intersect_free_face_scs As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_no_intersect_free_face_dts As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_no_intersect_free_face_sts As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX32 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_intersect_free_face_dcs As CalteNor.DoubleUnitInput3
+    Friend WithEvents dui_intersect_free_face_scs As CalteNor.DoubleUnitInput3
+    Friend WithEvents dui_intersect_free_face_dts As CalteNor.DoubleUnitInput3
+    Friend WithEvents dui_intersect_free_face_sts As CalteNor.DoubleUnitInput3
+    Friend WithEvents lbl_no_intersection_dcs As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_no_intersection_scs As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_no_intersection_dts As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_no_intersection_sts As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX10 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_at_sts As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_at_dts As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_dynamic_tensile_strength2 As CalteNor.DoubleUnitInput3
+    Friend WithEvents dui_static_compressive_strength2 As CalteNor.DoubleUnitInput3
+    Friend WithEvents dui_dynamic_compressive_strength2 As CalteNor.DoubleUnitInput3
+    Friend WithEvents lbl_at_dcs As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_at_scs As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_static_tensile_strength2 As CalteNor.DoubleUnitInput3
+    Friend WithEvents dui_expected_stress_at_free_face As CalteNor.DoubleUnitInput3
+    Friend WithEvents dui_boreholewall_sd As CalteNor.DoubleUnitInput3
+    Friend WithEvents dui_burden_scaled_distance As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX20 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX11 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX19 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_intercept_dcs As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX28 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_intercept_scs As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX29 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_intercept_dts As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX30 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_intercept_sts As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX31 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX22 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents ScaledDistanceLabel As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_reflection_distance As CalteNor.DoubleUnitInput3
+    Friend WithEvents dui_distance_to_borehole As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX34 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX35 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX43 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX41 As DevComponents.DotNetBar.LabelX
+End Class

@@ -1,0 +1,4 @@
+Partial Class ReflectionViewControl
+    Inherits ControlledControl
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class ReflectionViewControl
+    Inherits Aegis.ControlledControl
+
+End Class

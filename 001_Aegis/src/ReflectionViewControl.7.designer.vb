@@ -1,0 +1,4 @@
+Partial Class ReflectionViewControl
+    Inherits calmeZo.Aegis.UI.ControlledControl
+
+End Class

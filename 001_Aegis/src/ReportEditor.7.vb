@@ -1,0 +1,551 @@
+Imports System.ComponentModel
+Imports System.Drawing.Printing
+Imports DevComponents.DotNetBar
+Imports calmeZo.Aegis.UI
+
+Partial Public Class ReportEditor
+    Inherits ChildFormSuperClass
+    Implements INotifyPropertyChanged
+
+    ''' <summary>
+    ''' Refreshes the template navigation buttons and index label for the current report type and
+    ''' page context. Nothing changes unless the report is a template.
+    ''' </summary>
+    Sub sync_printer_controls()
+
+        ' Everything is first shown and enabled, then each context branch hides or disables what
+        ' does not apply. Keep this order, or branches that only hide or only disable would leave
+        ' stale state behind.
+        If m_RingSetReportPage.Report.Template Then
+
+            Me.btn_preivous_page.Visible = True
+            Me.btn_next_page.Visible = True
+            Me.lbl_ring_browser_index.Visible = True
+            Me.btn_items_blast.Enabled = True
+            Me.btn_items_ringset.Enabled = True
+            Me.btn_items_ring.Enabled = True
+            Me.btn_items_slot.Enabled = True
+            ' TemplateIndex is zero-based, so Previous is disabled on the first entry and Next on
+            ' the last, for example index 4 of 5.
+            Me.btn_preivous_page.Enabled = m_RingSetReportPage.TemplateIndex <> 0
+
+            Select Case m_RingSetReportPage.Report.Type
+
+                Case Report.ReportType.ProjectReport
+                    If m_ActiveReportPageEditor.Page.Context = IReportItem.ItemContext.Scenario Then
+
+                        Me.btn_next_page.Enabled = m_RingSetReportPage.TemplateIndex <> _global.ActiveProject.Scenarios.Count - 1
+
+                        ' The label shows the one-based position, so TemplateIndex 2 with 5
+                        ' scenarios passes "3" and "5".
+                        Me.lbl_ring_browser_index.Text = String.Format(My.Resources.UI_Strings.str_Scenario1,
+                                                                        (m_RingSetReportPage.TemplateIndex + 1).ToString,
+                                                                        _global.ActiveProject.Scenarios.Count.ToString)
+                    Else
+                        ' Only scenario pages step through entries in a project report. Other
+                        ' pages hide the navigation.
+                        Me.btn_preivous_page.Visible = False
+                        Me.btn_next_page.Visible = False
+                        Me.lbl_ring_browser_index.Visible = False
+                    End If
+
+                Case Report.ReportType.RingSetReport
+                    If m_ActiveReportPageEditor.Page.Context = IReportItem.ItemContext.Ring Then
+
+                        If m_RingSet IsNot Nothing Then
+                            Me.btn_next_page.Enabled = m_RingSetReportPage.TemplateIndex <> m_RingSet.RingEntities.Count - 1
+                        End If
+
+                        Me.lbl_ring_browser_index.Text = String.Format(My.Resources.UI_Strings.str_Ring1,
+                                                                    (m_RingSetReportPage.TemplateIndex + 1).ToString,
+                                                                    m_RingSet.RingEntities.Count.ToString)
+
+                    ElseIf m_ActiveReportPageEditor.Page.Context = IReportItem.ItemContext.RingSet Then
+
+                        ' A ring set page in a ring set report follows the scenario's active ring
+                        ' set instead of browsing. The index is aligned to that ring set and the
+                        ' navigation is hidden.
+                        If m_Scenario IsNot Nothing AndAlso m_Scenario.ActiveRingSet IsNot Nothing Then
+                            Dim index As Integer = m_Scenario.RingSets.IndexOf(m_Scenario.ActiveRingSet)
+                            If index >= 0 And index <= m_Scenario.RingSets.Count - 1 Then
+                                m_RingSetReportPage.TemplateIndex = index
+                            End If
+                        End If
+
+                        Me.btn_preivous_page.Visible = False
+                        Me.btn_next_page.Visible = False
+                        Me.lbl_ring_browser_index.Visible = False
+                    Else
+                        Me.btn_preivous_page.Visible = False
+                        Me.btn_next_page.Visible = False
+                        Me.lbl_ring_browser_index.Visible = False
+                    End If
+
+                Case Report.ReportType.BlastReport
+                    If m_ActiveReportPageEditor.Page.Context = IReportItem.ItemContext.Ring AndAlso m_Blast IsNot Nothing Then
+
+                        Me.lbl_ring_browser_index.Text = String.Format(My.Resources.UI_Strings.str_Ring1,
+                                                                        (m_RingSetReportPage.TemplateIndex + 1).ToString,
+                                                                        m_Blast.RingEntities.Count.ToString)
+                        Me.btn_next_page.Enabled = m_RingSetReportPage.TemplateIndex <> m_Blast.RingEntities.Count - 1
+
+                        ' In a blast report, ring pages cannot take ring set items.
+                        Me.btn_items_ringset.Enabled = False
+
+                    ElseIf m_ActiveReportPageEditor.Page.Context = IReportItem.ItemContext.RingSet AndAlso m_Blast IsNot Nothing Then
+
+                        Me.lbl_ring_browser_index.Text = String.Format(My.Resources.UI_Strings.str_Ring_Set,
+                                                                        (m_RingSetReportPage.TemplateIndex + 1).ToString,
+                                                                        m_Blast.Ringsets.Count.ToString)
+                        Me.btn_next_page.Enabled = m_RingSetReportPage.TemplateIndex <> m_Blast.Ringsets.Count - 1
+
+                        ' Ring set pages in a blast report cannot take ring or slot items.
+                        Me.btn_items_ring.Enabled = False
+                        Me.btn_items_slot.Enabled = False
+
+                    Else
+                        Me.btn_preivous_page.Visible = False
+                        Me.btn_next_page.Visible = False
+                        Me.lbl_ring_browser_index.Visible = False
+                    End If
+
+                Case Report.ReportType.ScenarioReport
+                    If m_ActiveReportPageEditor.Page.Context = IReportItem.ItemContext.RingSet Then
+
+                        ' An index greater than the ring set count is pulled back to the last ring
+                        ' set. With no ring sets this sets -1.
+                        If m_RingSetReportPage.TemplateIndex > m_Scenario.RingSets.Count Then
+                            m_RingSetReportPage.TemplateIndex = m_Scenario.RingSets.Count - 1
+                        End If
+
+                        Me.lbl_ring_browser_index.Text = String.Format(My.Resources.UI_Strings.str_Ring_Set,
+                                                                        (m_RingSetReportPage.TemplateIndex + 1).ToString,
+                                                                        m_Scenario.RingSets.Count.ToString)
+                        Me.btn_next_page.Enabled = m_RingSetReportPage.TemplateIndex <> m_Scenario.RingSets.Count - 1
+
+                        ' Blast items are not offered on ring set pages of a scenario report.
+                        Me.btn_items_blast.Enabled = False
+
+                    ElseIf m_ActiveReportPageEditor.Page.Context = IReportItem.ItemContext.Blast Then
+
+                        If m_RingSetReportPage.TemplateIndex > m_Scenario.Blasts.Count Then
+                            m_RingSetReportPage.TemplateIndex = m_Scenario.Blasts.Count - 1
+                        End If
+
+                        Me.lbl_ring_browser_index.Visible = True
+                        Me.btn_next_page.Enabled = m_RingSetReportPage.TemplateIndex <> m_Scenario.Blasts.Count - 1
+
+                        Me.lbl_ring_browser_index.Text = String.Format(My.Resources.UI_Strings.str_Blast2,
+                                                                    (m_RingSetReportPage.TemplateIndex + 1).ToString,
+                                                                    m_Scenario.Blasts.Count.ToString)
+
+                        ' Ring set items are not offered on blast pages of a scenario report.
+                        Me.btn_items_ringset.Enabled = False
+                    Else
+                        Me.btn_preivous_page.Visible = False
+                        Me.btn_next_page.Visible = False
+                        Me.lbl_ring_browser_index.Visible = False
+                    End If
+            End Select
+
+            ' Visibility changed above, so the status bar has to lay out its items again.
+            Me.StatusBarStrip1.RecalcLayout()
+
+        End If
+
+    End Sub
+
+
+    Private m_RingSetReportPage As ReportPrintDocument
+    Private m_ActiveReportPageEditor As ReportPageEditor
+
+    Private m_Loaded As Boolean
+
+    ''' <summary>
+    ''' Handles a page change by refreshing the property grid and every action group. It also marks
+    ''' the editor as loaded and enables saving.
+    ''' </summary>
+    Private Sub page_changed(ByVal a As Object, ByVal b As EventArgs)
+
+        Dim item As IReportItem
+
+        logger.Debug("Report page changed.")
+        logger.Debug("Page change source: {0}", a)
+
+        item = TryCast(a, IReportItem)
+        If item IsNot Nothing Then
+            logger.Debug("Setting report item selected in property grid. {0}", item.ToString)
+        End If
+
+        Me.PropertyGrid1.Refresh()
+
+        Me.setPageActions()
+
+
+        Me.setPrinterControls()
+
+        Me.setReportEditButtons()
+        Me.setReportExportButtons()
+        Me.setReportFileButtons()
+
+        m_Loaded = True
+
+        Me.btn_save.Enabled = True
+        logger.Debug("Report page change handled.")
+
+    End Sub
+
+
+    Private Sub cbo_print_select_printer_selected_index_changed(ByVal sender As Object,
+                                ByVal e As System.EventArgs) Handles cbo_print_select_printer.SelectedIndexChanged
+
+        Dim printer_item As DevComponents.Editors.ComboItem
+
+        ' The selection can be empty, for example while the list is cleared. The item's Tag holds
+        ' the printer name.
+        printer_item = TryCast(Me.cbo_print_select_printer.SelectedItem, DevComponents.Editors.ComboItem)
+        If printer_item Is Nothing Then Exit Sub
+
+        Dim printer As String = CStr(printer_item.Tag)
+        m_RingSetReportPage.switchToPrinter(printer)
+
+
+    End Sub
+
+    Private Sub cbo_print_select_paper_selected_index_changed(ByVal sender As Object,
+                                                               ByVal e As System.EventArgs) Handles cbo_print_select_paper.SelectedIndexChanged
+
+        Dim paperitem As DevComponents.Editors.ComboItem
+        Dim papersize As PaperSize
+
+        paperitem = TryCast(Me.cbo_print_select_paper.SelectedItem, DevComponents.Editors.ComboItem)
+        If paperitem Is Nothing Then Return
+        ' Each paper item carries its PaperSize in Tag.
+        papersize = CType(paperitem.Tag, PaperSize)
+
+        m_RingSetReportPage.PaperSize = papersize
+
+    End Sub
+
+
+    Private Sub client_panel_scroll(ByVal a As Object, ByVal b As EventArgs)
+
+        ' Adds a 20-pixel margin around the page editor, so an 800 x 1100 editor gives a scroll
+        ' area of 820 x 1120.
+        Me.ClientPanel1.AutoScrollMinSize = New Size(Me.m_ActiveReportPageEditor.Width + 20,
+                                                     Me.m_ActiveReportPageEditor.Height + 20)
+
+    End Sub
+
+    Private Sub print_preview(ByVal a As Object, ByVal b As EventArgs) Handles btn_print_preview.Click
+        Common.PrintHelper.DisplayPrintPreview(Me.print_document_builder)
+    End Sub
+
+    Private Sub print(ByVal a As Object, ByVal b As EventArgs) Handles btn_print.Click
+        Common.PrintHelper.DisplayPrintDialog(Me.print_document_builder)
+    End Sub
+
+    Private Sub paste_with_offset(ByVal a As Object, ByVal b As EventArgs) Handles btn_clipboard_paste.Click
+        m_ActiveReportPageEditor.paste(False)
+    End Sub
+
+    Private Sub paste_multiple(ByVal a As Object, ByVal b As EventArgs)
+        m_ActiveReportPageEditor.pasteMultiple(Me)
+    End Sub
+
+    Private Sub copy(ByVal a As Object, ByVal b As EventArgs) Handles btn_clipboard_copy.Click
+        m_ActiveReportPageEditor.copy()
+    End Sub
+
+    Private Sub cut(ByVal a As Object, ByVal b As EventArgs)
+
+
+        m_ActiveReportPageEditor.cut()
+
+    End Sub
+
+    Private Sub delete_item(ByVal a As Object, ByVal b As EventArgs) Handles btn_items_delete.Click
+        m_ActiveReportPageEditor.DeleteSelection()
+    End Sub
+
+    Private Sub delete_report_page(ByVal a As Object, ByVal b As EventArgs)
+
+        Dim page As ReportPage
+        Dim index As Integer
+
+        page = Me.ReportPageBrowser1.SelectedPage
+        If page IsNot Nothing Then
+
+            ' Confirmation is only asked for pages that contain items. The default button is No,
+            ' so Enter does not delete.
+            If page.Count > 0 Then
+                Dim result As DialogResult = MessageBox.Show(Me, My.Resources.UI_Strings.str_The_selected_page_contains_report,
+                                                             My.Resources.UI_Strings.str_Aegis_Delete_Report_Page,
+                                                             MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation,
+                                                             MessageBoxDefaultButton.Button2)
+
+
+                If result = DialogResult.No Then Exit Sub
+
+            End If
+
+        End If
+
+        index = Me.m_RingSetReportPage.Report.IndexOf(page)
+        Me.m_RingSetReportPage.Report.Remove(page)
+
+        ' A report always keeps at least one page. Removing the last one adds a blank page.
+        If m_RingSetReportPage.Report.Count = 0 Then
+
+            Me.m_RingSetReportPage.Report.Add(New ReportPage)
+
+        End If
+
+        ' Selects the page before the removed one, or the first page when index 0 was removed.
+        Me.ReportPageBrowser1.SelectedPage = Me.m_RingSetReportPage.Report(Math.Max(0, index - 1))
+
+    End Sub
+
+    ''' <summary>
+    ''' Moves the selected page one place earlier in the report. The page selection itself is not
+    ''' changed here. The first page stays put.
+    ''' </summary>
+    Private Sub select_previous(ByVal a As Object, ByVal b As EventArgs) Handles btn_page_up.Click
+
+        Dim idx As Integer
+
+        idx = Me.m_RingSetReportPage.Report.IndexOf(Me.ReportPageBrowser1.SelectedPage)
+
+
+        If idx > 0 Then
+
+
+            Me.m_RingSetReportPage.Report.Move(idx, idx - 1)
+
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Moves the selected page one place later. The last page stays put.
+    ''' </summary>
+    Private Sub select_next(ByVal a As Object, ByVal b As EventArgs) Handles btn_page_down.Click
+
+
+        Dim idx As Integer
+
+        idx = Me.m_RingSetReportPage.Report.IndexOf(Me.ReportPageBrowser1.SelectedPage)
+
+
+        If idx < Me.m_RingSetReportPage.Report.Count - 1 Then
+
+            Me.m_RingSetReportPage.Report.Move(idx, idx + 1)
+
+
+        End If
+
+    End Sub
+
+    Private Sub showExpressionEditor(ByVal a As Object, ByVal b As EventArgs)
+
+        Dim d As ExpansionExpressionBuilder
+        Dim p As HoleTableItem
+
+        If Me.m_ActiveReportPageEditor Is Nothing OrElse Me.m_ActiveReportPageEditor.SelectedItems.Count() = 0 Then Exit Sub
+
+        ' Only the first selected item is used, and only when it is a hole table.
+        p = TryCast(Me.m_ActiveReportPageEditor.SelectedItems(0), HoleTableItem)
+
+        If p Is Nothing Then Exit Sub
+
+        ' Passes the first ring of the active ring set when there is one. Otherwise the builder
+        ' gets Nothing for the ring.
+        If _global.ActiveProject.ActiveScenario IsNot Nothing AndAlso
+            _global.ActiveProject.ActiveScenario.ActiveRingSet IsNot Nothing AndAlso
+            _global.ActiveProject.ActiveScenario.ActiveRingSet.RingEntities(0) IsNot Nothing Then
+            d = New ExpansionExpressionBuilder(_global, _global.ActiveProject.ActiveScenario.ActiveRingSet.RingEntities(0), p)
+        Else
+            d = New ExpansionExpressionBuilder(_global, Nothing, p)
+        End If
+
+        d.ShowDialog(Me)
+
+    End Sub
+
+    Private Sub report_page_zoom_changed(ByVal a As Object, ByVal b As EventArgs) Handles slider_page_zoom.ValueChanged
+
+        Dim v As Integer
+
+        v = Me.slider_page_zoom.Value
+
+        Me.slider_page_zoom.Text = String.Format("{0}%", v.ToString)
+
+        If m_ActiveReportPageEditor IsNot Nothing Then
+
+            ' The slider value is a percentage, so 150 gives a display scale of 1.5.
+            m_ActiveReportPageEditor.DisplayScale = CType(v / 100.0, Single)
+
+        End If
+
+    End Sub
+
+    Private Sub report_portrait(ByVal a As Object, ByVal b As EventArgs)
+
+        m_RingSetReportPage.Landscape = False
+
+    End Sub
+
+    Private Sub report_landscape(ByVal a As Object, ByVal b As EventArgs) Handles btn_print_orientation_landscape.Click
+        m_RingSetReportPage.Landscape = True
+    End Sub
+
+    Private Sub bring_selection_to_front(ByVal a As Object, ByVal b As EventArgs) Handles mi_arrange_to_front.Click
+        m_ActiveReportPageEditor.BringSelectionToFront()
+    End Sub
+
+    Private Sub send_selection_to_back(ByVal a As Object, ByVal b As EventArgs) Handles mi_arrange_to_back.Click
+        m_ActiveReportPageEditor.SendSelectionToBack()
+    End Sub
+
+    Private Sub bring_selection_forward(ByVal a As Object, ByVal b As EventArgs)
+        m_ActiveReportPageEditor.bringSelectionForward()
+    End Sub
+
+    Private Sub bring_selection_backward(ByVal a As Object, ByVal b As EventArgs)
+        m_ActiveReportPageEditor.SendSelectionBackward()
+    End Sub
+
+    Private Sub select_previous_report_page(ByVal a As Object, ByVal b As EventArgs)
+        ' Bounds are not checked here. sync_printer_controls disables the buttons at the ends of
+        ' the range.
+        m_RingSetReportPage.TemplateIndex -= 1
+    End Sub
+
+    Private Sub select_next_report_page(ByVal a As Object, ByVal b As EventArgs) Handles btn_next_page.Click
+        m_RingSetReportPage.TemplateIndex += 1
+    End Sub
+
+    Private Sub showSettings(ByVal a As Object, ByVal b As EventArgs) Handles btn_settings.Click
+
+        Dim rsf As ReportSettingsForm = New ReportSettingsForm(Me._global, Me.m_RingSetReportPage.Report.ReportSettings)
+
+        rsf.ShowDialog(Me)
+
+    End Sub
+
+    ''' <summary>
+    ''' Inserts a new page directly after the selected page. In an empty report the page is simply
+    ''' added.
+    ''' </summary>
+    Private Sub add_page(ByVal a As Object, ByVal b As EventArgs)
+
+        Dim p As ReportPage
+        Dim index As Integer
+
+        If Me.m_RingSetReportPage.Report.Count = 0 Then
+
+            Me.m_RingSetReportPage.Report.Add(New ReportPage)
+
+        Else
+
+            p = Me.ReportPageBrowser1.SelectedPage
+            index = Me.m_RingSetReportPage.Report.IndexOf(p)
+            Me.m_RingSetReportPage.Report.Insert(index + 1, New ReportPage)
+
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Builds the document handed to preview and print. A template report is expanded into a new
+    ''' document bound to the current project, scenario, ring set or blast. Any other report prints
+    ''' from the editing document itself, so the settings below are written to it.
+    ''' </summary>
+    Private Function print_document_builder() As ReportPrintDocument
+
+        Dim rpd As ReportPrintDocument
+
+        rpd = Me.m_RingSetReportPage
+
+        If Me.m_RingSetReportPage.Report.Template Then
+
+            Select Case Me.m_RingSetReportPage.Report.Type
+
+                Case Report.ReportType.ProjectReport
+                    rpd = New ReportPrintDocument(New Report(Me.m_RingSetReportPage.Report, _global.ActiveProject))
+
+                Case Report.ReportType.ScenarioReport
+                    rpd = New ReportPrintDocument(New Report(Me.m_RingSetReportPage.Report, Me.m_Scenario))
+
+                Case Report.ReportType.RingSetReport
+                    rpd = New ReportPrintDocument(New Report(Me.m_RingSetReportPage.Report, Me.m_RingSet))
+
+                Case Report.ReportType.BlastReport
+                    rpd = New ReportPrintDocument(New Report(Me.m_RingSetReportPage.Report, Me.m_Blast))
+
+            End Select
+
+            ' Carries the browsed template entry into the new document.
+            rpd.SelectionIndex = Me.m_RingSetReportPage.TemplateIndex
+            ' Measurement stays suspended while the context properties are assigned one by one. It
+            ' is resumed once all of them are set.
+            rpd.SuspendMeasurement = True
+
+            rpd.Project = _global.ActiveProject
+
+            rpd.Scenario = Me.m_Scenario
+            rpd.RingSet = Me.m_RingSet
+            rpd.Blast = Me.m_Blast
+
+            ' The new document shares the editor's printer settings, so the page range set below
+            ' also applies to those settings.
+            rpd.PrinterSettings = Me.m_RingSetReportPage.PrinterSettings
+            rpd.SuspendMeasurement = False
+
+        Else
+
+            If Me.m_ActiveReportPageEditor.Page IsNot Nothing Then
+
+                Dim i As Integer = Me.m_RingSetReportPage.Report.IndexOf(Me.m_ActiveReportPageEditor.Page)
+                ' For a plain report, the page open in the editor becomes the selection index.
+                rpd.SelectionIndex = i
+
+            End If
+
+        End If
+
+        ' The paper size is applied to the document, its default page settings and the printer's
+        ' default page settings, so preview and print use the same size.
+        rpd.PaperSize = Me.m_RingSetReportPage.PaperSize
+
+        rpd.DefaultPageSettings.PaperSize = Me.m_RingSetReportPage.PaperSize
+        rpd.DefaultPageSettings.Landscape = Me.m_RingSetReportPage.DefaultPageSettings.Landscape
+
+        rpd.PrinterSettings.DefaultPageSettings.PaperSize = Me.m_RingSetReportPage.PaperSize
+        ' The dialog offers every page by default. A 4-page report gives a range of 1 to 4.
+        rpd.PrinterSettings.MinimumPage = 1
+        rpd.PrinterSettings.FromPage = 1
+        rpd.PrinterSettings.MaximumPage = rpd.Report.Count
+        rpd.PrinterSettings.ToPage = rpd.Report.Count
+
+        Return rpd
+
+    End Function
+
+#Region " Item Insertion Actions "
+
+    Private Sub insert_image(ByVal a As Object, ByVal b As EventArgs)
+        Me.m_ActiveReportPageEditor.InsertionType = GetType(ImageItem)
+    End Sub
+
+    Private Sub insert_text_area(ByVal a As Object, ByVal b As EventArgs) Handles mi_item_text.Click
+        Me.m_ActiveReportPageEditor.InsertionType = GetType(TextItem)
+    End Sub
+
+    Private Sub insert_picture_text(ByVal a As Object, ByVal b As EventArgs) Handles mi_item_image.Click
+        Me.m_ActiveReportPageEditor.InsertionType = GetType(ImageItem)
+    End Sub
+
+#End Region
+
+End Class

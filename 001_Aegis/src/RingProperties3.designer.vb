@@ -1,0 +1,422 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class RingProperties3
+    Inherits Aegis.ChildFormSuperClass
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(RingProperties3))
+        Me.SuperTooltip1 = New DevComponents.DotNetBar.SuperTooltip()
+        Me.PanelEx3 = New DevComponents.DotNetBar.PanelEx()
+        Me.btn_cancel = New DevComponents.DotNetBar.ButtonX()
+        Me.btn_ok = New DevComponents.DotNetBar.ButtonX()
+        Me.SuperTabControl = New DevComponents.DotNetBar.SuperTabControl()
+        Me.SuperTabControlPanel1 = New DevComponents.DotNetBar.SuperTabControlPanel()
+        Me.PanelEx2 = New DevComponents.DotNetBar.PanelEx()
+        Me.txt_ring_name = New DevComponents.DotNetBar.Controls.TextBoxX()
+        Me.GroupPanel2 = New DevComponents.DotNetBar.Controls.GroupPanel()
+        Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
+        Me.LabelX5 = New DevComponents.DotNetBar.LabelX()
+        Me.lbl_surveyed = New DevComponents.DotNetBar.LabelX()
+        Me.lbl_locked = New DevComponents.DotNetBar.LabelX()
+        Me.lbl_surveyedholes = New DevComponents.DotNetBar.LabelX()
+        Me.PictureBox1 = New System.Windows.Forms.PictureBox()
+        Me.LabelX2 = New DevComponents.DotNetBar.LabelX()
+        Me.SuperTabItem1 = New DevComponents.DotNetBar.SuperTabItem()
+        Me.SuperTabControlPanel4 = New DevComponents.DotNetBar.SuperTabControlPanel()
+        Me.EvaluationResultsGrid = New DevComponents.DotNetBar.SuperGrid.SuperGridControl()
+        Me.tab_evaluation = New DevComponents.DotNetBar.SuperTabItem()
+        Me.SuperTabControlPanel3 = New DevComponents.DotNetBar.SuperTabControlPanel()
+        Me.PanelEx4 = New DevComponents.DotNetBar.PanelEx()
+        Me.PropertyViewer = New Aegis.PropertyViewer()
+        Me.SuperTabItem3 = New DevComponents.DotNetBar.SuperTabItem()
+        Me.SuperTabControlPanel2 = New DevComponents.DotNetBar.SuperTabControlPanel()
+        Me.txtb_description = New CalteNor.EnhancedRichTextbox()
+        Me.tab_comments = New DevComponents.DotNetBar.SuperTabItem()
+        Me.PanelEx3.SuspendLayout()
+        CType(Me.SuperTabControl, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuperTabControl.SuspendLayout()
+        Me.SuperTabControlPanel1.SuspendLayout()
+        Me.PanelEx2.SuspendLayout()
+        Me.GroupPanel2.SuspendLayout()
+        Me.TableLayoutPanel1.SuspendLayout()
+        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuperTabControlPanel4.SuspendLayout()
+        Me.SuperTabControlPanel3.SuspendLayout()
+        Me.PanelEx4.SuspendLayout()
+        Me.SuperTabControlPanel2.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'SuperTooltip1
+        '
+        resources.ApplyResources(Me.SuperTooltip1, "SuperTooltip1")
+        Me.SuperTooltip1.LicenseKey = "YOUR-DOTNETBAR-LICENSE-KEY"
+        '
+        'PanelEx3
+        '
+        Me.PanelEx3.CanvasColor = System.Drawing.SystemColors.Control
+        Me.PanelEx3.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
+        Me.PanelEx3.Controls.Add(Me.btn_cancel)
+        Me.PanelEx3.Controls.Add(Me.btn_ok)
+        Me.PanelEx3.Controls.Add(Me.SuperTabControl)
+        Me.PanelEx3.DisabledBackColor = System.Drawing.Color.Empty
+        resources.ApplyResources(Me.PanelEx3, "PanelEx3")
+        Me.PanelEx3.Name = "PanelEx3"
+        Me.PanelEx3.Style.Alignment = System.Drawing.StringAlignment.Center
+        Me.PanelEx3.Style.BackColor1.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground
+        Me.PanelEx3.Style.BackColor2.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground2
+        Me.PanelEx3.Style.BorderColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.PanelEx3.Style.ForeColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.PanelEx3.Style.GradientAngle = 90
+        '
+        'btn_cancel
+        '
+        Me.btn_cancel.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        resources.ApplyResources(Me.btn_cancel, "btn_cancel")
+        Me.btn_cancel.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
+        Me.btn_cancel.Name = "btn_cancel"
+        Me.btn_cancel.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
+        '
+        'btn_ok
+        '
+        Me.btn_ok.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
+        resources.ApplyResources(Me.btn_ok, "btn_ok")
+        Me.btn_ok.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
+        Me.btn_ok.Name = "btn_ok"
+        Me.btn_ok.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
+        '
+        'SuperTabControl
+        '
+        resources.ApplyResources(Me.SuperTabControl, "SuperTabControl")
+        Me.SuperTabControl.BackColor = System.Drawing.Color.White
+        '
+        '
+        '
+        '
+        '
+        '
+        Me.SuperTabControl.ControlBox.CloseBox.Name = ""
+        '
+        '
+        '
+        Me.SuperTabControl.ControlBox.MenuBox.Name = ""
+        Me.SuperTabControl.ControlBox.Name = ""
+        Me.SuperTabControl.ControlBox.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.SuperTabControl.ControlBox.MenuBox, Me.SuperTabControl.ControlBox.CloseBox})
+        Me.SuperTabControl.ControlBox.Visible = False
+        Me.SuperTabControl.Controls.Add(Me.SuperTabControlPanel2)
+        Me.SuperTabControl.Controls.Add(Me.SuperTabControlPanel4)
+        Me.SuperTabControl.Controls.Add(Me.SuperTabControlPanel3)
+        Me.SuperTabControl.Controls.Add(Me.SuperTabControlPanel1)
+        Me.SuperTabControl.ForeColor = System.Drawing.Color.Black
+        Me.SuperTabControl.Name = "SuperTabControl"
+        Me.SuperTabControl.ReorderTabsEnabled = True
+        Me.SuperTabControl.SelectedTabIndex = 0
+        Me.SuperTabControl.Tabs.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.SuperTabItem1, Me.SuperTabItem3, Me.tab_evaluation, Me.tab_comments})
+        '
+        'SuperTabControlPanel1
+        '
+        Me.SuperTabControlPanel1.Controls.Add(Me.PanelEx2)
+        resources.ApplyResources(Me.SuperTabControlPanel1, "SuperTabControlPanel1")
+        Me.SuperTabControlPanel1.Name = "SuperTabControlPanel1"
+        Me.SuperTabControlPanel1.TabItem = Me.SuperTabItem1
+        '
+        'PanelEx2
+        '
+        Me.PanelEx2.CanvasColor = System.Drawing.SystemColors.Control
+        Me.PanelEx2.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
+        Me.PanelEx2.Controls.Add(Me.txt_ring_name)
+        Me.PanelEx2.Controls.Add(Me.GroupPanel2)
+        Me.PanelEx2.Controls.Add(Me.PictureBox1)
+        Me.PanelEx2.Controls.Add(Me.LabelX2)
+        Me.PanelEx2.DisabledBackColor = System.Drawing.Color.Empty
+        resources.ApplyResources(Me.PanelEx2, "PanelEx2")
+        Me.PanelEx2.Name = "PanelEx2"
+        Me.PanelEx2.Style.Alignment = System.Drawing.StringAlignment.Center
+        Me.PanelEx2.Style.BackColor1.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground
+        Me.PanelEx2.Style.BackColor2.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground2
+        Me.PanelEx2.Style.Border = DevComponents.DotNetBar.eBorderType.SingleLine
+        Me.PanelEx2.Style.BorderColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.PanelEx2.Style.ForeColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.PanelEx2.Style.GradientAngle = 90
+        '
+        'txt_ring_name
+        '
+        '
+        '
+        '
+        Me.txt_ring_name.Border.Class = ""
+        Me.txt_ring_name.Border.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        resources.ApplyResources(Me.txt_ring_name, "txt_ring_name")
+        Me.txt_ring_name.Name = "txt_ring_name"
+        Me.txt_ring_name.PreventEnterBeep = True
+        '
+        'GroupPanel2
+        '
+        resources.ApplyResources(Me.GroupPanel2, "GroupPanel2")
+        Me.GroupPanel2.BackColor = System.Drawing.Color.Transparent
+        Me.GroupPanel2.CanvasColor = System.Drawing.SystemColors.Control
+        Me.GroupPanel2.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
+        Me.GroupPanel2.Controls.Add(Me.TableLayoutPanel1)
+        Me.GroupPanel2.DisabledBackColor = System.Drawing.Color.Empty
+        Me.GroupPanel2.DrawTitleBox = False
+        Me.GroupPanel2.Name = "GroupPanel2"
+        '
+        '
+        '
+        Me.GroupPanel2.Style.BackColor = System.Drawing.Color.FromArgb(CType(CType(150, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.GroupPanel2.Style.BackColor2 = System.Drawing.Color.FromArgb(CType(CType(150, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.GroupPanel2.Style.BackColorGradientAngle = 90
+        Me.GroupPanel2.Style.BorderBottom = DevComponents.DotNetBar.eStyleBorderType.Solid
+        Me.GroupPanel2.Style.BorderBottomWidth = 1
+        Me.GroupPanel2.Style.BorderColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.GroupPanel2.Style.BorderLeft = DevComponents.DotNetBar.eStyleBorderType.Solid
+        Me.GroupPanel2.Style.BorderLeftWidth = 1
+        Me.GroupPanel2.Style.BorderRight = DevComponents.DotNetBar.eStyleBorderType.Solid
+        Me.GroupPanel2.Style.BorderRightWidth = 1
+        Me.GroupPanel2.Style.BorderTop = DevComponents.DotNetBar.eStyleBorderType.Solid
+        Me.GroupPanel2.Style.BorderTopWidth = 1
+        Me.GroupPanel2.Style.CornerDiameter = 1
+        Me.GroupPanel2.Style.CornerType = DevComponents.DotNetBar.eCornerType.Rounded
+        Me.GroupPanel2.Style.TextColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.GroupPanel2.Style.TextLineAlignment = DevComponents.DotNetBar.eStyleTextAlignment.Near
+        '
+        '
+        '
+        Me.GroupPanel2.StyleMouseDown.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        '
+        '
+        '
+        Me.GroupPanel2.StyleMouseOver.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        '
+        'TableLayoutPanel1
+        '
+        resources.ApplyResources(Me.TableLayoutPanel1, "TableLayoutPanel1")
+        Me.TableLayoutPanel1.Controls.Add(Me.LabelX5, 0, 1)
+        Me.TableLayoutPanel1.Controls.Add(Me.lbl_surveyed, 1, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.lbl_locked, 1, 1)
+        Me.TableLayoutPanel1.Controls.Add(Me.lbl_surveyedholes, 0, 0)
+        Me.TableLayoutPanel1.Name = "TableLayoutPanel1"
+        '
+        'LabelX5
+        '
+        resources.ApplyResources(Me.LabelX5, "LabelX5")
+        '
+        '
+        '
+        Me.LabelX5.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        Me.LabelX5.Name = "LabelX5"
+        Me.LabelX5.PaddingBottom = 8
+        '
+        'lbl_surveyed
+        '
+        resources.ApplyResources(Me.lbl_surveyed, "lbl_surveyed")
+        '
+        '
+        '
+        Me.lbl_surveyed.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        Me.lbl_surveyed.Name = "lbl_surveyed"
+        Me.lbl_surveyed.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
+        '
+        'lbl_locked
+        '
+        resources.ApplyResources(Me.lbl_locked, "lbl_locked")
+        '
+        '
+        '
+        Me.lbl_locked.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        Me.lbl_locked.Name = "lbl_locked"
+        Me.lbl_locked.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
+        '
+        'lbl_surveyedholes
+        '
+        resources.ApplyResources(Me.lbl_surveyedholes, "lbl_surveyedholes")
+        '
+        '
+        '
+        Me.lbl_surveyedholes.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        Me.lbl_surveyedholes.Name = "lbl_surveyedholes"
+        Me.lbl_surveyedholes.PaddingBottom = 8
+        '
+        'PictureBox1
+        '
+        Me.PictureBox1.Image = My.Resources.Resources.ring_48x48
+        resources.ApplyResources(Me.PictureBox1, "PictureBox1")
+        Me.PictureBox1.Name = "PictureBox1"
+        Me.PictureBox1.TabStop = False
+        '
+        'LabelX2
+        '
+        '
+        '
+        '
+        Me.LabelX2.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        resources.ApplyResources(Me.LabelX2, "LabelX2")
+        Me.LabelX2.Name = "LabelX2"
+        '
+        'SuperTabItem1
+        '
+        Me.SuperTabItem1.AttachedControl = Me.SuperTabControlPanel1
+        Me.SuperTabItem1.GlobalItem = False
+        Me.SuperTabItem1.Name = "SuperTabItem1"
+        resources.ApplyResources(Me.SuperTabItem1, "SuperTabItem1")
+        '
+        'SuperTabControlPanel4
+        '
+        Me.SuperTabControlPanel4.Controls.Add(Me.EvaluationResultsGrid)
+        resources.ApplyResources(Me.SuperTabControlPanel4, "SuperTabControlPanel4")
+        Me.SuperTabControlPanel4.Name = "SuperTabControlPanel4"
+        Me.SuperTabControlPanel4.TabItem = Me.tab_evaluation
+        '
+        'EvaluationResultsGrid
+        '
+        resources.ApplyResources(Me.EvaluationResultsGrid, "EvaluationResultsGrid")
+        Me.EvaluationResultsGrid.FilterExprColors.SysFunction = System.Drawing.Color.DarkRed
+        Me.EvaluationResultsGrid.LicenseKey = "YOUR-DOTNETBAR-LICENSE-KEY"
+        Me.EvaluationResultsGrid.Name = "EvaluationResultsGrid"
+        '
+        '
+        '
+        Me.EvaluationResultsGrid.PrimaryGrid.SelectionGranularity = DevComponents.DotNetBar.SuperGrid.SelectionGranularity.Row
+        Me.EvaluationResultsGrid.PrimaryGrid.UseAlternateRowStyle = True
+        '
+        'tab_evaluation
+        '
+        Me.tab_evaluation.AttachedControl = Me.SuperTabControlPanel4
+        Me.tab_evaluation.GlobalItem = False
+        Me.tab_evaluation.Name = "tab_evaluation"
+        resources.ApplyResources(Me.tab_evaluation, "tab_evaluation")
+        Me.tab_evaluation.Visible = False
+        '
+        'SuperTabControlPanel3
+        '
+        Me.SuperTabControlPanel3.Controls.Add(Me.PanelEx4)
+        resources.ApplyResources(Me.SuperTabControlPanel3, "SuperTabControlPanel3")
+        Me.SuperTabControlPanel3.Name = "SuperTabControlPanel3"
+        Me.SuperTabControlPanel3.TabItem = Me.SuperTabItem3
+        '
+        'PanelEx4
+        '
+        Me.PanelEx4.CanvasColor = System.Drawing.SystemColors.Control
+        Me.PanelEx4.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
+        Me.PanelEx4.Controls.Add(Me.PropertyViewer)
+        Me.PanelEx4.DisabledBackColor = System.Drawing.Color.Empty
+        resources.ApplyResources(Me.PanelEx4, "PanelEx4")
+        Me.PanelEx4.Name = "PanelEx4"
+        Me.PanelEx4.Style.Alignment = System.Drawing.StringAlignment.Center
+        Me.PanelEx4.Style.BackColor1.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBackground
+        Me.PanelEx4.Style.Border = DevComponents.DotNetBar.eBorderType.SingleLine
+        Me.PanelEx4.Style.BorderColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelBorder
+        Me.PanelEx4.Style.ForeColor.ColorSchemePart = DevComponents.DotNetBar.eColorSchemePart.PanelText
+        Me.PanelEx4.Style.GradientAngle = 90
+        '
+        'PropertyViewer
+        '
+        Me.PropertyViewer.DisplayBaseUnits = True
+        resources.ApplyResources(Me.PropertyViewer, "PropertyViewer")
+        Me.PropertyViewer.Name = "PropertyViewer"
+        '
+        'SuperTabItem3
+        '
+        Me.SuperTabItem3.AttachedControl = Me.SuperTabControlPanel3
+        Me.SuperTabItem3.GlobalItem = False
+        Me.SuperTabItem3.Name = "SuperTabItem3"
+        resources.ApplyResources(Me.SuperTabItem3, "SuperTabItem3")
+        '
+        'SuperTabControlPanel2
+        '
+        Me.SuperTabControlPanel2.Controls.Add(Me.txtb_description)
+        resources.ApplyResources(Me.SuperTabControlPanel2, "SuperTabControlPanel2")
+        Me.SuperTabControlPanel2.Name = "SuperTabControlPanel2"
+        Me.SuperTabControlPanel2.TabItem = Me.tab_comments
+        '
+        'txtb_description
+        '
+        '
+        '
+        '
+        Me.txtb_description.BackgroundStyle.Class = ""
+        Me.txtb_description.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        resources.ApplyResources(Me.txtb_description, "txtb_description")
+        Me.txtb_description.Name = "txtb_description"
+        Me.txtb_description.RichText = ""
+        Me.txtb_description.Rtf = ""
+        '
+        'tab_comments
+        '
+        Me.tab_comments.AttachedControl = Me.SuperTabControlPanel2
+        Me.tab_comments.GlobalItem = False
+        Me.tab_comments.Name = "tab_comments"
+        resources.ApplyResources(Me.tab_comments, "tab_comments")
+        Me.tab_comments.Visible = False
+        '
+        'RingProperties3
+        '
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Controls.Add(Me.PanelEx3)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D
+        Me.HelpButton = True
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "RingProperties3"
+        Me.PanelEx3.ResumeLayout(False)
+        CType(Me.SuperTabControl, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SuperTabControl.ResumeLayout(False)
+        Me.SuperTabControlPanel1.ResumeLayout(False)
+        Me.PanelEx2.ResumeLayout(False)
+        Me.PanelEx2.PerformLayout()
+        Me.GroupPanel2.ResumeLayout(False)
+        Me.GroupPanel2.PerformLayout()
+        Me.TableLayoutPanel1.ResumeLayout(False)
+        Me.TableLayoutPanel1.PerformLayout()
+        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SuperTabControlPanel4.ResumeLayout(False)
+        Me.SuperTabControlPanel3.ResumeLayout(False)
+        Me.PanelEx4.ResumeLayout(False)
+        Me.SuperTabControlPanel2.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents SuperTooltip1 As DevComponents.DotNetBar.SuperTooltip
+    Friend WithEvents PanelEx3 As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents btn_cancel As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btn_ok As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents SuperTabControl As DevComponents.DotNetBar.SuperTabControl
+    Friend WithEvents SuperTabControlPanel1 As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents PanelEx2 As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents txt_ring_name As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents GroupPanel2 As DevComponents.DotNetBar.Controls.GroupPanel
+    Friend WithEvents lbl_locked As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX5 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_surveyed As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_surveyedholes As DevComponents.DotNetBar.LabelX
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents LabelX2 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents SuperTabItem1 As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents SuperTabControlPanel3 As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents PanelEx4 As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents PropertyViewer As Aegis.PropertyViewer
+    Friend WithEvents SuperTabItem3 As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents SuperTabControlPanel2 As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents txtb_description As CalteNor.EnhancedRichTextbox
+    Friend WithEvents tab_comments As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents SuperTabControlPanel4 As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents tab_evaluation As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents EvaluationResultsGrid As DevComponents.DotNetBar.SuperGrid.SuperGridControl
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+End Class

@@ -1,0 +1,55 @@
+Imports System.ComponentModel
+Imports DevComponents.DotNetBar
+
+Public Class RingProperties3
+
+    Private _analysis_id As String
+
+    Private _ring As RingEntity
+    Private _ringModel As RingEntityModel
+
+    Private _okPressed As Boolean = False
+
+
+    Public ReadOnly Property RingModel As RingEntityModel
+        Get
+            ' Built once on first read; later changes to _ring do not rebuild it.
+            If _ringModel Is Nothing Then
+                _ringModel = New RingEntityModel(_ring)
+            End If
+            Return _ringModel
+        End Get
+    End Property
+
+
+    Public Sub cancelbuttonpressed(ByVal sender As Object, ByVal e As EventArgs) Handles btn_cancel.Click
+        Me.Close()
+    End Sub
+
+
+    Public Sub okbuttonpressed(ByVal sender As Object, ByVal e As EventArgs) Handles btn_ok.Click
+        ' Set before Close, because the closing check reads this flag.
+        _okPressed = True
+        Me.Close()
+    End Sub
+
+
+    Private Sub OnFormClosing(ByVal a As Object, ByVal b As EventArgs)
+
+        ' Any close but OK, including Cancel or the close box, puts the ring's Id back to the
+        ' stored analysis value.
+        If Not _okPressed Then
+
+            If _ring IsNot Nothing Then
+                _ring.Id = _analysis_id
+            End If
+
+        End If
+
+    End Sub
+
+
+    Private Sub RingProperties_HelpButtonClicked(ByVal a As Object, ByVal b As CancelEventArgs)
+        AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_RING_PROPERTIES_WINDOW)
+    End Sub
+End Class

@@ -1,0 +1,25 @@
+Public Class RingViewExplosiveContextMenuButtonItem : Inherits ExplosiveContextMenuButtonItem
+
+    Public Sub New(interaction_object As BlastManagementFormInteractionObject, ex As UUBase.Common.Core.Explosive)
+
+        MyBase.New(interaction_object, ex)
+    End Sub
+
+    Protected Overrides Sub OnClick()
+
+        MyBase.OnClick()
+
+
+            If Not Explosive Is Nothing Then
+
+
+                ' Selects every charge using this explosive in the active ring only; a null
+                ' explosive selects nothing.
+                InteractionObject.SelectAllInActiveRing(Explosive)
+
+            End If
+
+
+    End Sub
+
+End Class

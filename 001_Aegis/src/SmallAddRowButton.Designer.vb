@@ -1,0 +1,2 @@
+Partial Class SmallAddRowButton
+End Class

@@ -1,0 +1,55 @@
+Partial Class TimingSceneSettingsSection
+    Inherits AbstractTreeBasedOptionsSection
+
+    Friend WithEvents node_parent As DevComponents.AdvTree.Node
+    Friend WithEvents node_general As DevComponents.AdvTree.Node
+    Friend WithEvents node_ring_markers As DevComponents.AdvTree.Node
+    Friend WithEvents node_holes As DevComponents.AdvTree.Node
+    Friend WithEvents SuperTabControlPanel_Overlays As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents chk_scale As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chk_compass As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents lbl_minor_grid_lines As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX11 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX4 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents tab_overlays As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents SuperTabControlPanel_RingMarkers As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents ls_planned As CalteNor.CustomLineStylePickerButton
+    Friend WithEvents LabelX3 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_ring_marker_fixed_width As CalteNor.DoubleUnitInput3
+    Friend WithEvents ls_surveyed_ring As CalteNor.CustomLineStylePickerButton
+    Friend WithEvents lbl_selected_point1 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents ls_edited_ring As CalteNor.CustomLineStylePickerButton
+    Friend WithEvents lbl_fit_series As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_fixed_marker_length As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_data_point As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_data_points As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX8 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents tab_ring_markers As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents SuperTabControlPanel_Holes As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents cp_by_explosive_unavailable_holes As CalteNor.CustomColorPickerButton
+    Friend WithEvents dui_enabled_hole_color_opacity As CalteNor.DoubleUnitInput3
+    Friend WithEvents cbo_hole_drawing_mode As CalteNor.EnumerationComboBox
+    Friend WithEvents ls_explosive_holes As CalteNor.CustomLineStylePickerButton
+    Friend WithEvents ls_explosive_unavailable_holes As CalteNor.CustomLineStylePickerButton
+    Friend WithEvents cbo_hole_explosive_drawing As CalteNor.EnumerationComboBox
+    Friend WithEvents LabelX19 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_explosive_header As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX23 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_explosive_unavailable_hole As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_explosive_multiple_mode As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_explosive_explosive_hole_outline As DevComponents.DotNetBar.LabelX
+    Friend WithEvents tab_holes As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents chk_grid_show As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents LabelX1 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents chk_show_ring_labels As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents LabelX10 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX6 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents cbo_how_to_calc_ring_markers As CalteNor.EnumerationComboBox
+    Friend WithEvents lbl_explosive_bg_opacity As DevComponents.DotNetBar.LabelX
+    Friend WithEvents node_labels As DevComponents.AdvTree.Node
+    Friend WithEvents SuperTabControlPanel_Labels As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents ts_ids As CalteNor.CustomTextStylePickerButton
+    Friend WithEvents ts_delays As CalteNor.CustomTextStylePickerButton
+    Friend WithEvents LabelX26 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX29 As DevComponents.DotNetBar.LabelX
+End Class

@@ -1,0 +1,143 @@
+Partial Public Class TimingSceneSettingsSection
+    Inherits AbstractTreeBasedOptionsSection
+
+    Private avum As TimingViewSettings
+
+    Private Sub cbo_how_to_calc_ring_markers_Changed(ByVal a As Object, ByVal b As System.EventArgs)
+
+        ' The model is updated before the input states, so the Select below reads the value that
+        ' was just stored.
+        avum.RingMarkerPositionSettings.HowToCalculateRingMarker = cbo_how_to_calc_ring_markers.SelectedEnumValue
+
+        ' The fixed width can be edited only in FixedWidth mode; every other mode makes it
+        ' read-only.
+        Select Case avum.RingMarkerPositionSettings.HowToCalculateRingMarker
+            Case RingMarkerScreenElementSettings.RingMarkerLengthType.FixedWidth
+                dui_ring_marker_fixed_width.IsInputReadOnly = False
+
+            Case Else
+                dui_ring_marker_fixed_width.IsInputReadOnly = True
+        End Select
+
+        ' The label's enabled state follows the input so the two never disagree.
+        lbl_fixed_marker_length.Enabled = Not dui_ring_marker_fixed_width.IsInputReadOnly
+    End Sub
+
+    Private Sub upd_gui(ByVal positionMode As HolesPositioningSettings.PositioningType)
+
+        Dim visi As Boolean = False
+
+        ' RelativeHoles is the only mode that shows the spacing group; any other value hides all
+        ' six controls.
+        Select Case positionMode
+
+            Case HolesPositioningSettings.PositioningType.RelativeHoles
+                visi = True
+
+        End Select
+
+        grpLbl_RelativeHoles.Visible = visi
+
+        lblUniform.Visible = visi
+        lblSpacingRatio.Visible = visi
+        chk_uniform.Visible = visi
+
+        spacing_ratio.Visible = visi
+        lblPercentage.Visible = visi
+
+    End Sub
+
+    Private Sub OnHolePositionSettingsChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs)
+
+        ' Only a change to the position mode is mirrored into the combo; every other property
+        ' change on these settings is ignored.
+        If e.PropertyName = avum.holes_positioning_settings.PropertyName(Function(c) c.HolePositionMode) Then
+
+            ' The handler is detached while the combo is set from the model, so this programmatic
+            ' change is not treated as a user choice and written straight back into the settings.
+            RemoveHandler cbo_hole_position_mode.SelectedIndexChanged, AddressOf avuq
+            cbo_hole_position_mode.SelectedEnumValue = avum.HolePositionSettings.HolePositionMode
+
+            ' The relative-holes inputs are refreshed here because the handler that normally
+            ' follows a combo change is detached at this point.
+            Call upd_gui(avum.HolePositionSettings.HolePositionMode)
+
+            AddHandler cbo_hole_position_mode.SelectedIndexChanged, AddressOf avuq
+
+        End If
+
+    End Sub
+
+    Private Sub OnRingMarkerSettingsChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs)
+
+        If e.PropertyName = avum.RingMarkerPositionSettings.PropertyName(Function(c) c.HowToCalculateRingMarker) Then
+
+            ' The same detach-set-reattach pattern keeps the model and the combo from echoing each
+            ' other's changes.
+            RemoveHandler cbo_how_to_calc_ring_markers.SelectedIndexChanged, AddressOf cbo_how_to_calc_ring_markers_Changed
+            cbo_how_to_calc_ring_markers.SelectedEnumValue = avum.RingMarkerPositionSettings.HowToCalculateRingMarker
+            AddHandler cbo_how_to_calc_ring_markers.SelectedIndexChanged, AddressOf cbo_how_to_calc_ring_markers_Changed
+        End If
+
+    End Sub
+
+    Private Sub OnHoleDrawingSettingsChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs)
+
+        If e.PropertyName = avum.HoleDrawingSettings.PropertyName(Function(c) c.SelectedHoleDrawingMode) Then
+
+            RemoveHandler cbo_hole_drawing_mode.SelectedIndexChanged, AddressOf avur
+            cbo_hole_drawing_mode.SelectedEnumValue = avum.HoleDrawingSettings.SelectedHoleDrawingMode
+            AddHandler cbo_hole_drawing_mode.SelectedIndexChanged, AddressOf avur
+
+        End If
+
+    End Sub
+
+    Private Sub OnExplosiveDrawingSettingsChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs)
+
+        If e.PropertyName = avum.HoleDrawingSettings.ColorHolesByExplosiveSettings.PropertyName(Function(c) c.ExplosiveHoleDrawingMode) Then
+
+            RemoveHandler cbo_hole_explosive_drawing.SelectedIndexChanged, AddressOf avuu
+
+            cbo_hole_explosive_drawing.SelectedEnumValue = avum.HoleDrawingSettings.ColorHolesByExplosiveSettings.ExplosiveHoleDrawingMode
+            AddHandler cbo_hole_explosive_drawing.SelectedIndexChanged, AddressOf avuu
+
+        End If
+
+    End Sub
+
+    Private Sub OnLabelsStyleChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs)
+
+        ' Select Case True takes the first case whose test is true, so one event updates at most
+        ' one label combo.
+        Select Case True
+
+            Case e.PropertyName = avum.HolesLabelsStyle.PropertyName(Function(c) c.HoleLabelPosition)
+
+                RemoveHandler cbo_hole_label_position.SelectedIndexChanged, AddressOf avus
+
+                cbo_hole_label_position.SelectedEnumValue = avum.HolesLabelsStyle.HoleLabelPosition
+
+                AddHandler cbo_hole_label_position.SelectedIndexChanged, AddressOf avus
+
+            Case e.PropertyName = avum.HolesLabelsStyle.PropertyName(Function(c) c.DelayLabelPosition)
+
+                RemoveHandler cbo_delay_label_position.SelectedIndexChanged, AddressOf avut
+
+                cbo_delay_label_position.SelectedEnumValue = avum.HolesLabelsStyle.DelayLabelPosition
+
+                AddHandler cbo_delay_label_position.SelectedIndexChanged, AddressOf avut
+
+        End Select
+
+    End Sub
+
+    Friend Shared Function AlwaysTrue() As Boolean
+        Return True
+    End Function
+
+    Friend Shared Function AlwaysFalse() As Boolean
+        Return False
+    End Function
+
+End Class

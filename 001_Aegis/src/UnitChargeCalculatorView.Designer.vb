@@ -1,0 +1,113 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
+Partial Class UnitChargeCalculatorView
+    Inherits ControlledControl
+
+    'Control overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Control Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents SuperTooltip1 As DevComponents.DotNetBar.SuperTooltip
+    Friend WithEvents btn_increase_digits As SmallIncreaseDecimalButtonItem
+    Friend WithEvents btn_decrease_digits As SmallDecreaseDecimalButtonItem
+    Friend WithEvents btn_clear As SmallClearButtonItem
+    Friend WithEvents btn_help As SmallHelpButtonItem
+    Friend WithEvents PanelEx1 As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents panel_right As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents panel_outside_graph As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents panel_advanced As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents LabelX3 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_unit_charge_length2 As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX10 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_time_to_free_face2 As CalteNor.DoubleUnitInput3
+    Friend WithEvents bar_top As DevComponents.DotNetBar.Bar
+    Friend WithEvents panel_data As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents dui_unit_charge_energy2 As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX14 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX16 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_unit_charge_weight2 As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX18 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_unit_charge_volume2 As CalteNor.DoubleUnitInput3
+    Friend WithEvents panel_comments As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents rtb_comments As CalteNor.EnhancedRichTextbox
+    Friend WithEvents lbl_comments_sub_heading As DevComponents.DotNetBar.LabelX
+    Friend WithEvents panel_calculated_values As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents Label17 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_thermochemical_pressure As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX15 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_explosive_detonation_pressure As CalteNor.DoubleUnitInput3
+    Friend WithEvents lbl_calculated_values_sub_heading As DevComponents.DotNetBar.LabelX
+    Friend WithEvents panel_rock_properties As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents Label1 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_dynamic_compressive_strength As CalteNor.DoubleUnitInput3
+    Friend WithEvents dui_pwave As CalteNor.DoubleUnitInput3
+    Friend WithEvents dui_swave As CalteNor.DoubleUnitInput3
+    Friend WithEvents dui_crack_velocity As CalteNor.DoubleUnitInput3
+    Friend WithEvents Label3 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_dynamic_tensile_strength As CalteNor.DoubleUnitInput3
+    Friend WithEvents dui_rock_density As CalteNor.DoubleUnitInput3
+    Friend WithEvents Label4 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_static_compressive_strength As CalteNor.DoubleUnitInput3
+    Friend WithEvents panel_sts As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents btn_open_rock As OpenRockDatabaseButton
+    Friend WithEvents Label2 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents Label18 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents cbo_rock As RockComboBox
+    Friend WithEvents dui_static_tensile_strength As CalteNor.DoubleUnitInput3
+    Friend WithEvents lbl_rock_parameters_sub_heading As DevComponents.DotNetBar.LabelX
+    Friend WithEvents panel_other_explosive_parameters As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents Label10 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_bulk_internal_energy As CalteNor.DoubleUnitInput3
+    Friend WithEvents Label8 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX37 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_charge_density As CalteNor.DoubleUnitInput3
+    Friend WithEvents dui_ideal_detonation_velocity As CalteNor.DoubleUnitInput3
+    Friend WithEvents panel_explosive_parameters As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents btn_open_explosive As OpenExplosiveDatabaseButton
+    Friend WithEvents dui_charge_diameter As CalteNor.DoubleUnitInput3
+    Friend WithEvents Label12 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents Label5 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents cbo_explosive As ExplosiveComboBox
+    Friend WithEvents lbl_explosive_parameters_sub_heading As DevComponents.DotNetBar.LabelX
+    Friend WithEvents panel_current_pattern As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents dui_current_pattern_burden As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX19 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents panel_hole_diameter As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents lbl_error_hole_diameter As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_hole_diameter As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX20 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_current_pattern_sub_heading As DevComponents.DotNetBar.LabelX
+    Friend WithEvents panel_info As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents panel_title As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents lbl_show_details As DevComponents.DotNetBar.LabelX
+    Friend WithEvents lbl_title As DevComponents.DotNetBar.LabelX
+    Friend WithEvents panel_charge_diameter As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents lbl_charge_diamter_error As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_impulse_force As CalteNor.DoubleUnitInput3
+    Friend WithEvents LabelX13 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX17 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_internal_surface_area As CalteNor.DoubleUnitInput3
+    Friend WithEvents PanelEx3 As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents lbl_error_VOD_at_charge_diameter As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX23 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents dui_vod_at_charge_diameter As CalteNor.DoubleUnitInput3
+    Friend WithEvents lbl_error_explosive As DevComponents.DotNetBar.LabelX
+    Friend WithEvents PanelEx2 As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents lbl_error_rock As DevComponents.DotNetBar.LabelX
+    Friend WithEvents picturebox_impulse As System.Windows.Forms.PictureBox
+    Friend WithEvents UnitChargeFigure1 As UnitChargeFigure
+    Friend WithEvents btn_play As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btn_copy As SmallCopyMenuButtonItem
+    Friend WithEvents btn_show_additional_values As SmallShowDetailsButtonItem
+    Friend WithEvents btn_options As SmallSettingsMenuButtonItemWithBasicControlUnitSelection
+End Class

@@ -1,0 +1,48 @@
+Imports UU_CAD
+Imports UUBase.Common.Math.Geometry
+
+Public Class WireframeFileImporter
+    Inherits System.ComponentModel.BackgroundWorker
+
+#Region "Public Properties"
+    Public Property FilePath As String
+    Public Property FileName As String
+    ''' <summary>
+    ''' The length unit that the file's coordinates are written in.
+    ''' </summary>
+    Public Property FileUnits As UUBase.Common.Math.Units.Length.Unit
+    Public Property Color As Color
+    Public Property Name As String
+    Public Property Type As AegisMesh.MeshType
+
+    ''' <summary>
+    ''' Typed as IEnumerable rather than List, unlike the two properties below, so callers can only
+    ''' enumerate it and must copy it before indexing or adding.
+    ''' </summary>
+    Public Property Meshes As IEnumerable(Of Mesh)
+    Public Property CADMeshes As List(Of CADMesh)
+    Public Property AegisMeshes As List(Of AegisMesh)
+
+#End Region
+
+    Friend Shared Function AlwaysTrue() As Boolean
+        Return True
+    End Function
+
+    Friend Shared Function AlwaysFalse() As Boolean
+        Return False
+    End Function
+
+End Class
+
+Friend Class ILLicenseModule
+
+    Friend Shared Function AlwaysTrue() As Boolean
+        Return True
+    End Function
+
+    Friend Shared Function AlwaysFalse() As Boolean
+        Return False
+    End Function
+
+End Class

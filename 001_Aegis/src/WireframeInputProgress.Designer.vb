@@ -1,0 +1,82 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class WireframeInputProgress
+    Inherits ChildFormSuperClass
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(WireframeInputProgress))
+        Me.abortButton = New System.Windows.Forms.Button()
+        Me.ProgressBar1 = New System.Windows.Forms.ProgressBar()
+        Me.importLabel = New System.Windows.Forms.Label()
+        Me.GradientPanel1 = New CalteNor.Common.Components.GradientPanel(Me.components)
+        Me.GradientPanel1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'abortButton
+        '
+        resources.ApplyResources(Me.abortButton, "abortButton")
+        Me.abortButton.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.abortButton.Name = "abortButton"
+        Me.abortButton.UseVisualStyleBackColor = True
+        '
+        'ProgressBar1
+        '
+        resources.ApplyResources(Me.ProgressBar1, "ProgressBar1")
+        Me.ProgressBar1.Name = "ProgressBar1"
+        '
+        'importLabel
+        '
+        resources.ApplyResources(Me.importLabel, "importLabel")
+        Me.importLabel.BackColor = System.Drawing.Color.Transparent
+        Me.importLabel.Name = "importLabel"
+        '
+        'GradientPanel1
+        '
+        resources.ApplyResources(Me.GradientPanel1, "GradientPanel1")
+        Me.GradientPanel1.Controls.Add(Me.importLabel)
+        Me.GradientPanel1.Controls.Add(Me.ProgressBar1)
+        Me.GradientPanel1.Controls.Add(Me.abortButton)
+        Me.GradientPanel1.EndColor = System.Drawing.Color.FromArgb(CType(CType(179, Byte), Integer), CType(CType(212, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.GradientPanel1.GradientAngle = 90.0!
+        Me.GradientPanel1.Name = "GradientPanel1"
+        Me.GradientPanel1.StartColor = System.Drawing.Color.FromArgb(CType(CType(227, Byte), Integer), CType(CType(239, Byte), Integer), CType(CType(255, Byte), Integer))
+        '
+        'WireframeInputProgress
+        '
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.abortButton
+        Me.Controls.Add(Me.GradientPanel1)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "WireframeInputProgress"
+        Me.GradientPanel1.ResumeLayout(False)
+        Me.GradientPanel1.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents abortButton As System.Windows.Forms.Button
+    Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
+    Friend WithEvents importLabel As System.Windows.Forms.Label
+    Friend WithEvents GradientPanel1 As CalteNor.Common.Components.GradientPanel
+End Class

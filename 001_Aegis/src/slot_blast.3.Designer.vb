@@ -1,0 +1,4 @@
+Partial Class slot_blast
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,19 @@
+Imports UUBase.Common.Math.Geometry
+Imports System.ComponentModel
+Imports System.Xml.Serialization
+Imports IREDES.Core
+
+Namespace IREDES.Core
+
+    ''' <summary>
+    ''' A stope holds its named rings and the drill assigned to them.
+    ''' </summary>
+    Public Class Stope
+
+        Public ReadOnly Property Name As String
+        Public ReadOnly Property Rings As List(Of Ring)
+        Public Property Drill As Drill
+
+    End Class
+
+End Namespace

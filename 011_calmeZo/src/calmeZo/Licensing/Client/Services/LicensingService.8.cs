@@ -1,0 +1,53 @@
+using System;
+using System.Linq;
+using System.Threading.Tasks;
+using calmeZo.Licensing.Client.Services.Interfaces;
+using calmeZo.Licensing.Common.Extensions;
+
+namespace calmeZo.Licensing.Client.Services
+{
+    public partial class LicensingService : ILicensingService, IDisposable
+    {
+        /// <summary>
+        /// Certificates are checked one at a time, each awaited before the next starts.
+        /// </summary>
+        private async Task LoadStoredLicensesAsync()
+        {
+            var certificates = (await certificateService.GetStoredLicensesAsync()).ToList();
+            foreach (var certificate in certificates)
+            {
+                await CheckCertificateAsync(certificate);
+            }
+        }
+
+        private async Task RegistrationCheckAsync()
+        {
+            var status = await CheckRegistrationStatusAsync();
+            if (status == RegistrationStatus.Registered)
+            {
+                var webServerStatus = await CheckWebServerStatusAsync();
+                if (webServerStatus == WebServerStatus.ReachBilling)
+                {
+                    await apiService.UnRegisterAsync();
+                }
+            }
+
+            // Local licenses are always deleted, even when the machine was not registered or the
+            // server could not be reached.
+            await certificateService.DeleteAllAsync();
+            // Status is read again after deletion, so the log reflects the state after cleanup,
+            // not the earlier check.
+            status = await CheckRegistrationStatusAsync();
+
+            // Still registered after deleting every stored license counts as an error.
+            if (status == RegistrationStatus.Registered)
+            {
+                logger.Error($"*** License Error :{status.ToString()} ***");
+            }
+            else
+            {
+                logger.Information($"Certificate status is {status.ToString()}");
+            }
+        }
+    }
+}

@@ -1,0 +1,24 @@
+using System.ComponentModel;
+
+namespace calmeZo.Licensing.Common.Extensions
+{
+  /// <summary>
+  /// NotRegistered is zero; RegistrationMatchesDifferentServer is 5, the last of six implicit
+  /// values.
+  /// </summary>
+  public enum RegistrationStatus
+  {
+    [Description("Not Registered")]
+    NotRegistered,
+    [Description("Registered")]
+    Registered,
+    [Description("Invalid Registration")]
+    Invalid,
+    [Description("Banned")]
+    Banned,
+    [Description("Error")]
+    Error,
+    [Description("Registration Matches Different Server")]
+    RegistrationMatchesDifferentServer, // 0x00000005
+  }
+}

@@ -1,0 +1,6 @@
+using System.Collections.Generic;
+
+internal class ValueIndex
+{
+    internal static Dictionary<string, int> NameIndex;
+}

@@ -1,0 +1,22 @@
+using System.Collections.Generic;
+
+namespace calmeZo.Licensing.Models.Schema
+{
+    /// <summary>
+    /// A province, with the offices, mines and companies placed in it.
+    /// </summary>
+    public class Province : BaseModel
+    {
+        #region Navigational Properties
+        public virtual ICollection<Office> Offices { get; set; }
+        public virtual ICollection<Mine> Mines { get; set; }
+        public virtual ICollection<Company> Companies { get; set; }
+        #endregion Navigational Properties
+
+        public Province()
+            : base()
+        {
+
+        }
+    }
+}

@@ -1,0 +1,9 @@
+/// <summary>
+/// Empty class with only a parameterless constructor, holding no state or behaviour.
+/// </summary>
+internal class ILLicenseModule
+{
+    public ILLicenseModule()
+    {
+    }
+}

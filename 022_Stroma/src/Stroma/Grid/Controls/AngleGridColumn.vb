@@ -1,0 +1,26 @@
+Imports DevComponents.DotNetBar.SuperGrid
+
+Namespace Stroma.Grid.Controls
+Friend Class AngleGridColumn
+   Inherits GridColumn
+
+
+Private mangleAngles As Boolean
+
+Public Function GetAngleConverter() As UUBase.Common.Math.IAngleConverter
+  Return m_AngleDataConverter
+End Function
+Private m_AngleDataConverter As UUBase.Common.Math.IAngleConverter
+
+Public Function IsAngleEnabled() As Boolean
+  Return mangleAngles
+End Function
+
+''' <summary>
+''' This changes only the flag; the converter returned by GetAngleConverter stays as it is.
+''' </summary>
+Public Sub SetAngleEnabled(ByVal value As Boolean)
+  mangleAngles = value
+End Sub
+End Class
+End Namespace

@@ -1,0 +1,283 @@
+Imports System.ComponentModel
+Imports devDept.Eyeshot
+Imports devDept.Eyeshot.Entities
+Imports UUBase.Common.DataStructures
+Imports UUBase.Common.Math.Units
+
+Namespace CAD
+Partial Public Class CADViewportControl
+    Inherits UserControl
+    Implements INotifyPropertyChanged, IBaseOrTargetUnit
+
+#Region "Meshes"
+
+    Private Sub OnMeshesCollectionChanged(e As Object, x As Specialized.NotifyCollectionChangedEventArgs)
+        If x.OldItems IsNot Nothing Then
+            For Each mesh As CADMesh In x.OldItems
+                CADViewport.Entities.Remove(mesh.BlockReference)
+                If GetSectionViewEnabled() Or _forceUpdate Then
+                    ' Walk backwards so RemoveAt(i) does not shift the entries still to be
+                    ' visited.
+                    For i As Integer = _linearPaths.Count - 1 To 0 Step -1
+                        Dim Entity As LinearPath = _linearPaths(i)
+                        ' Only outlines whose EntityData is this exact mesh instance are dropped.
+                        ' Outlines of other meshes stay.
+                        If TypeOf (Entity.EntityData) Is CADMesh AndAlso CType(Entity.EntityData, CADMesh) Is mesh Then
+                            ' The outline is taken out of _block and out of the tracking list
+                            ' together, so the two stay in step.
+                            _block.Entities.Remove(Entity)
+                            _linearPaths.RemoveAt(i)
+                        End If
+                    Next
+                End If
+                ' Runs after the block reference has left the scene, so the scene never holds a
+                ' disposed mesh graphic.
+                mesh.disposeDevDeptEntity(CADViewport)
+            Next
+        End If
+
+        If x.NewItems IsNot Nothing Then
+            For Each mesh As CADMesh In x.NewItems
+                AddMeshEntities(mesh)
+            Next
+            ' Zoom only when this batch is the whole collection, i.e. it was loaded into an empty
+            ' list, and no paths are shown. Adding 3 meshes to an empty list gives 3 = 3 and
+            ' zooms. Adding 1 to a list of 4 gives 1 <> 5 and keeps the view. "And" evaluates both
+            ' sides, so _cadLinearPaths must already be set.
+            If x.NewItems.Count = _meshes.Count And _cadLinearPaths.Count = 0 Then
+                ZoomFit()
+            End If
+        End If
+
+        ' One redraw after the whole batch rather than one per item.
+        CADViewport.Invalidate()
+    End Sub
+
+    Private Sub OnMeshElementPropertyChanged(e As Object, x As ObservableCollectionWithElementPropertyChanged(Of CADMesh).ElementPropertyChangedEventArgs)
+        Select Case x.PropertyName
+            Case NameOf(CADMesh.VisibleOnCanvasChangedNotifiesSnapys)
+                _isNavigating = True
+            Case NameOf(CADMesh.Visible)
+                ' Only hiding sets the flag. Showing a mesh again just redraws.
+                If Not x.Element.Visible Then _isNavigating = True
+            ' Rotation needs no extra state. The Invalidate below is enough.
+            Case NameOf(CADMesh.Rotation)
+        End Select
+        CADViewport.Invalidate()
+    End Sub
+
+    ''' <summary>
+    ''' Walks _meshes itself, so it relies on the old items still being in the collection when this
+    ''' runs.
+    ''' </summary>
+    Private Sub OnMeshesReset(e As Object, x As EventArgs)
+        For Each mesh As CADMesh In _meshes
+            CADViewport.Entities.Remove(mesh.BlockReference)
+            If GetSectionViewEnabled() Or _forceUpdate Then
+                For i As Integer = _linearPaths.Count - 1 To 0 Step -1
+                    Dim Entity As LinearPath = _linearPaths(i)
+                    If TypeOf (Entity.EntityData) Is CADMesh AndAlso CType(Entity.EntityData, CADMesh) Is mesh Then
+                        CADViewport.Entities.Remove(Entity)
+                        _linearPaths.RemoveAt(i)
+                    End If
+                Next
+            End If
+            mesh.disposeDevDeptEntity(CADViewport)
+        Next
+        CADViewport.Invalidate()
+    End Sub
+#End Region
+
+#Region "CADPaths"
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property CADPaths As ObservableCollectionWithElementPropertyChanged(Of CADLinearPath)
+        Get
+            Return _cadLinearPaths
+        End Get
+        Set(value As ObservableCollectionWithElementPropertyChanged(Of CADLinearPath))
+            ' Same instance: skip, so entities are not added twice and handlers are not hooked
+            ' twice.
+            If _cadLinearPaths Is value Then Exit Property
+            ' The old collection's graphics leave the scene and its handlers are unhooked, so it
+            ' no longer drives this viewport.
+            If _cadLinearPaths IsNot Nothing Then
+                For Each Entity In _cadLinearPaths
+                    CADViewport.Entities.Remove(Entity.BlockReference)
+                    Entity.disposeDevDeptEntity(CADViewport)
+                Next
+                RemoveHandler _cadLinearPaths.CollectionChanged, AddressOf OnPathsCollectionChanged
+                RemoveHandler _cadLinearPaths.NotifyCollectionAboutToBeReset, AddressOf OnPathsReset
+                RemoveHandler _cadLinearPaths.ElementPropertyChanged, AddressOf OnPathElementPropertyChanged
+            End If
+            _cadLinearPaths = value
+            If _cadLinearPaths IsNot Nothing Then
+                AddHandler _cadLinearPaths.CollectionChanged, AddressOf OnPathsCollectionChanged
+                AddHandler _cadLinearPaths.NotifyCollectionAboutToBeReset, AddressOf OnPathsReset
+                AddHandler _cadLinearPaths.ElementPropertyChanged, AddressOf OnPathElementPropertyChanged
+
+                ' CollectionChanged only reports later changes, so items already present are added
+                ' here.
+                For Each Entity In _cadLinearPaths
+                    CADViewport.Entities.Add(Entity.devDeptEntity(CADViewport))
+                Next
+                ' Zooms on every non-null assignment, even when the collection is empty.
+                ZoomFit()
+            End If
+        End Set
+    End Property
+
+    Private Sub OnPathsCollectionChanged(e As Object, x As Specialized.NotifyCollectionChangedEventArgs)
+        If x.OldItems IsNot Nothing Then
+            For Each Entity As CADLinearPath In x.OldItems
+                CADViewport.Entities.Remove(Entity.BlockReference)
+                Entity.disposeDevDeptEntity(CADViewport)
+            Next
+        End If
+        If x.NewItems IsNot Nothing Then
+            For Each Entity As CADLinearPath In x.NewItems
+                CADViewport.Entities.Add(Entity.devDeptEntity(CADViewport))
+            Next
+            ' Same zoom rule as for meshes: first load into an empty list, with no meshes present.
+            If x.NewItems.Count = _cadLinearPaths.Count And _meshes.Count = 0 Then
+                ZoomFit()
+            End If
+        End If
+
+        CADViewport.Invalidate()
+    End Sub
+
+    Private Sub OnPathsReset(e As Object, x As EventArgs)
+        ' Walks the collection itself, so it relies on the items still being present when this
+        ' runs.
+        For Each Entity In CADPaths
+            CADViewport.Entities.Remove(Entity.BlockReference)
+            Entity.disposeDevDeptEntity(CADViewport)
+        Next
+        CADViewport.Invalidate()
+    End Sub
+
+    Private Sub OnPathElementPropertyChanged(e As Object, x As ObservableCollectionWithElementPropertyChanged(Of CADLinearPath).ElementPropertyChangedEventArgs)
+        Select Case x.PropertyName
+            Case NameOf(CADLinearPath.VisibleOnCanvasChangedNotifiesSnapys)
+                _isNavigating = True
+            ' NameOf gives only the text "Rotation", so this matches a path property of that name.
+            Case NameOf(CADMesh.Rotation)
+        End Select
+        CADViewport.Invalidate()
+    End Sub
+
+#End Region
+
+#Region "CADPlanes"
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property CADPlanes As ObservableCollectionWithElementPropertyChanged(Of CADPlane)
+        Get
+            Return _cadPlanes
+        End Get
+        Set(value As ObservableCollectionWithElementPropertyChanged(Of CADPlane))
+            If _cadPlanes Is value Then Exit Property
+
+            If _cadPlanes IsNot Nothing Then
+                For Each Entity In _cadPlanes
+                    CADViewport.Entities.Remove(Entity.BlockReference)
+                    Entity.disposeDevDeptEntity(CADViewport)
+                Next
+                RemoveHandler _cadPlanes.CollectionChanged, AddressOf OnPlanesCollectionChanged
+                RemoveHandler _cadPlanes.NotifyCollectionAboutToBeReset, AddressOf OnPlanesReset
+                RemoveHandler _cadPlanes.ElementPropertyChanged, AddressOf OnPlaneElementPropertyChanged
+            End If
+            _cadPlanes = value
+            If _cadPlanes IsNot Nothing Then
+                AddHandler _cadPlanes.CollectionChanged, AddressOf OnPlanesCollectionChanged
+                AddHandler _cadPlanes.NotifyCollectionAboutToBeReset, AddressOf OnPlanesReset
+                AddHandler _cadPlanes.ElementPropertyChanged, AddressOf OnPlaneElementPropertyChanged
+
+                For Each Entity In _cadPlanes
+                    CADViewport.Entities.Add(Entity.devDeptEntity(CADViewport))
+                Next
+                ZoomFit()
+            End If
+        End Set
+    End Property
+
+    Private Sub OnPlanesCollectionChanged(e As Object, x As Specialized.NotifyCollectionChangedEventArgs)
+        If x.OldItems IsNot Nothing Then
+            For Each Entity As CADPlane In x.OldItems
+                CADViewport.Entities.Remove(Entity.BlockReference)
+                Entity.disposeDevDeptEntity(CADViewport)
+            Next
+        End If
+        If x.NewItems IsNot Nothing Then
+            For Each Entity As CADPlane In x.NewItems
+                CADViewport.Entities.Add(Entity.devDeptEntity(CADViewport))
+            Next
+            ' Only meshes block this zoom. Paths and entities already shown do not.
+            If x.NewItems.Count = _cadPlanes.Count And _meshes.Count = 0 Then
+                ZoomFit()
+            End If
+        End If
+        CADViewport.Invalidate()
+    End Sub
+
+    Private Sub OnPlanesReset(e As Object, x As EventArgs)
+        For Each Entity In CADPlanes
+            CADViewport.Entities.Remove(Entity.BlockReference)
+            Entity.disposeDevDeptEntity(CADViewport)
+        Next
+        CADViewport.Invalidate()
+    End Sub
+
+    Private Sub OnPlaneElementPropertyChanged(e As Object, x As ObservableCollectionWithElementPropertyChanged(Of CADPlane).ElementPropertyChangedEventArgs)
+        Select Case x.PropertyName
+            Case NameOf(CADPlane.VisibleOnCanvasChangedNotifiesSnapys)
+                _isNavigating = True
+        End Select
+        CADViewport.Invalidate()
+    End Sub
+#End Region
+
+#Region "CADEntites"
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property CADEntities As ObservableCollectionWithElementPropertyChanged(Of CADEntity)
+        Get
+            Return _entities2
+        End Get
+        Set(value As ObservableCollectionWithElementPropertyChanged(Of CADEntity))
+            ' Same instance: skip, so entities are not added twice and handlers are not hooked
+            ' twice.
+            If _entities2 Is value Then Exit Property
+            If _entities2 IsNot Nothing Then
+                For Each Entity In _entities2
+                    CADViewport.Entities.Remove(Entity.BlockReference)
+                    Entity.disposeDevDeptEntity(CADViewport)
+                Next
+                RemoveHandler _entities2.CollectionChanged, AddressOf OnEntitiesChanged
+                RemoveHandler _entities2.NotifyCollectionAboutToBeReset, AddressOf OnEntitiesReset
+                RemoveHandler _entities2.ElementPropertyChanged, AddressOf OnEntityElementPropertyChanged
+            End If
+
+            _entities2 = value
+
+            If _entities2 IsNot Nothing Then
+
+                AddHandler _entities2.CollectionChanged, AddressOf OnEntitiesChanged
+                AddHandler _entities2.NotifyCollectionAboutToBeReset, AddressOf OnEntitiesReset
+                AddHandler _entities2.ElementPropertyChanged, AddressOf OnEntityElementPropertyChanged
+
+                ' Items already in the new collection are added here, since CollectionChanged only
+                ' reports later changes.
+                For Each Entity In _entities2
+                    CADViewport.Entities.Add(Entity.devDeptEntity(CADViewport))
+                Next
+                ZoomFit()
+            End If
+        End Set
+    End Property
+#End Region
+
+End Class
+
+End Namespace

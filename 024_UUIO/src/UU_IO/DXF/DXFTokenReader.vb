@@ -1,0 +1,118 @@
+Imports System.IO
+Imports UU_IO.DXF.Exceptions
+
+Namespace UU_IO.DXF
+    Partial Public Class DXFTokenReader
+        Implements IDisposable
+
+        Private fileName As String
+        Private stream As Stream
+        Private reader As StreamReader
+
+#Region "Events"
+
+        Public Event ReportProgress(ByVal progressPercentage As Integer)
+
+#End Region
+
+#Region "Properties"
+
+        Public Property CurrentToken() As DXFCurrentToken
+
+#End Region
+
+#Region "Methods"
+
+        Public Function ReadNext() As Boolean
+
+            Dim result As Boolean
+            Dim reader As StreamReader
+
+            Dim code As String = Nothing
+            Dim value As String = Nothing
+
+            ' The reader is created on the first call and reused, so every later call continues
+            ' from the same buffered position in the stream.
+            If Me.reader Is Nothing Then
+                Me.reader = New StreamReader(Me.stream)
+            End If
+
+            reader = Me.reader
+
+            ' Each token is two lines, a group code and then its value. At end of stream
+            ' CurrentToken becomes Nothing and False is returned.
+            If reader.Peek() > -1 Then
+                code = reader.ReadLine()
+                ' A code line with no value line after it throws DXFParsingException instead of
+                ' producing a half token.
+                If (reader.Peek() = -1) Then
+                    Throw New DXFParsingException(My.Resources.RESX_ErrGroupCode)
+                Else
+                    value = reader.ReadLine()
+                    Me.CurrentToken = New DXFCurrentToken(code, value)
+                End If
+
+            Else
+                Me.CurrentToken = Nothing
+                result = False
+                Return result
+            End If
+
+            'report progress
+            RaiseEvent ReportProgress(Convert.ToInt32((Me.reader.BaseStream.Position * 100) / Me.reader.BaseStream.Length))
+            ' An empty stream returns earlier, so the progress division never runs with a zero
+            ' Length. Position counts what the reader has buffered, for example 512 of 2048 bytes
+            ' reports 25.
+            result = True
+            Return result
+        End Function
+
+#End Region
+
+#Region "Dispose"
+
+        Private disposedValue As Boolean
+
+        Protected Overridable Sub Dispose(disposing As Boolean)
+            If Not (Me.disposedValue) Then
+
+                If (disposing) Then
+                    If Me.reader IsNot Nothing Then
+                        Me.reader.Close()
+                        Me.reader.Dispose()
+                    End If
+                    If Me.stream IsNot Nothing Then
+                        Me.stream.Close()
+                        Me.stream.Dispose()
+                    End If
+                End If
+
+            End If
+            ' The flag is set even when disposing is False, so any later call releases nothing.
+            Me.disposedValue = True
+        End Sub
+
+        ' This code added by Visual Basic to correctly implement the disposable pattern.
+        Public Sub Dispose() Implements IDisposable.Dispose
+            ' Do not change this code.  Put cleanup code in Dispose(disposing As Boolean) above.
+            Dispose(True)
+            GC.SuppressFinalize(Me)
+        End Sub
+
+#End Region
+
+        Partial Public Class DXFCurrentToken
+
+#Region "Properties"
+
+            Property GroupCode() As Integer
+            Property Value() As String
+
+#End Region
+
+        End Class
+
+    End Class
+
+
+End Namespace

@@ -1,0 +1,15 @@
+Namespace UU_IO.DXF.Geometry
+''' <summary>
+''' The layer and DXF colour code shared by every geometry type.
+''' </summary>
+Public MustInherit Class GeometricEntity
+
+#Region "Properties"
+
+    Public Property Layer As String
+    Public Property DXFColorCode As Integer
+
+#End Region
+
+End Class
+End Namespace

@@ -1,0 +1,15 @@
+Imports DevComponents.DotNetBar
+Imports DevComponents.DotNetBar.SuperGrid
+
+Public Class BasicGridContextMenu
+    Inherits DevComponents.DotNetBar.ButtonItem
+
+
+    ''' <summary>
+    ''' Base ignores grid_panel; overriding menus can use it to adjust entries.
+    ''' </summary>
+    Public Overridable Overloads Sub Popup(p As System.Drawing.Point, grid_panel As DevComponents.DotNetBar.SuperGrid.GridPanel)
+        MyBase.Popup(p)
+    End Sub
+
+End Class

@@ -1,0 +1,6 @@
+Public Interface IDisplayDecimals
+    ''' <summary>
+    ''' This is how many decimals we display in the tables and data views
+    ''' </summary>
+    Property RoundToNumberOfDecimals() As Integer
+End Interface

@@ -1,0 +1,7 @@
+Partial Public Interface IProvideEndorsement
+    Property Endorse As EndorsementDelegate
+End Interface
+
+Partial Public Interface IProvidePreventativeEndorsement
+    Property PreventativeEndorse As EndorsementDelegate
+End Interface

@@ -1,0 +1,57 @@
+Imports UUBase.Common.Math
+Imports UUBase.Common.Math.Units
+Imports UUBase.Extensions
+
+Public Partial Class SphericalScaledDistanceByEnergySelectorControl
+
+    ''' <summary>
+    ''' Index 1 matches the TargetIndex used for the imperial text in UpdateValues.
+    ''' </summary>
+    Private Sub btn_imperial_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_imperial.Click
+        Me.SelectedUnitIndex = 1
+    End Sub
+
+    Private Sub btn_metric_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_metric.Click
+        Me.SelectedUnitIndex = 0
+    End Sub
+
+
+    Public Overrides Sub UpdateValues(ByVal unit_converter As UnitConverter, ByVal base_value As Double)
+        Dim converter As SphericalScaledDistanceByEnergyConverter
+        Dim m_cm_value As String
+        Dim m_cm_width As Integer
+        Dim i_ft_value As String
+        Dim i_ft_width As Integer
+
+        converter = TryCast(unit_converter, SphericalScaledDistanceByEnergyConverter)
+        ' A NaN or zero value, like a converter of another type, leaves all four texts unchanged.
+        If (base_value.isNanOrZero()) Then
+            converter = Nothing
+        End If
+
+
+        If Not converter Is Nothing Then
+
+            ' TargetIndex must be set before ConvertFromBase and getName, which both read it; the
+            ' converter is left at index 1 afterwards.
+            converter.TargetIndex = 0
+            m_cm_value = String.Format(t.SR_STToWithSpaceST, New Rounding(Rounding.RoundingOptions.Normal, 0.01).RoundToString(converter.ConvertFromBase(base_value)), converter.getName(converter.TargetIndex))
+            m_cm_width = TextRenderer.MeasureText(m_cm_value, Me.Font).Width
+
+            converter.TargetIndex = 1
+            i_ft_value = String.Format(t.SR_STToWithSpaceST, New Rounding(Rounding.RoundingOptions.Normal, 0.01).RoundToString(converter.ConvertFromBase(base_value)), converter.getName(converter.TargetIndex))
+            i_ft_width = TextRenderer.MeasureText(i_ft_value, Me.Font).Width
+
+            ' All four texts get the same width, the wider measured text plus 10; texts of 84 and
+            ' 97 pixels give 107.
+            Dim max_width = Math.Max(m_cm_width, i_ft_width) + 10
+
+            btn_metric.Text = String.Format(t.str_span_width_span_span_width_Spherical, max_width, m_cm_value)
+            btn_imperial.Text = String.Format(t.str_span_width_span_span_width_Spherical1, max_width, i_ft_value)
+            lbl_metric.Text = String.Format(t.str_span_width_Metric_span_span_width8, max_width)
+            lbl_imperial.Text = String.Format(t.str_span_width_Imperial_span_span_width8, max_width)
+
+        End If
+    End Sub
+
+End Class
