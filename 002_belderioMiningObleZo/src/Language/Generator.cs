@@ -20,7 +20,7 @@ namespace belderio.Mining.ObleZo.Language
     StringBuilder sb = new StringBuilder();
     StringBuilder line = new StringBuilder();
 
-    internal static string GenerateCodeFromStatementCollection(ICollection<Statement> iStatements)
+    internal static string GenerateCodeFromStatementCollection(params Statement[] iStatements)
     {
       var generator = new Generator();
       generator.GenerateCode(iStatements);
