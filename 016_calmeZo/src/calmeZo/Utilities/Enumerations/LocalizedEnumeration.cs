@@ -1,3 +1,4 @@
+using System.Drawing;
 using System.Linq;
 using System.Resources;
 
@@ -11,6 +12,23 @@ namespace calmeZo.Utilities.Enumerations
     {
         private readonly string localizedName;
         private readonly ResourceManager resourceManager;
+
+        /// <summary>
+        /// A value whose localized text is the string that <paramref name="resourceManager"/> holds
+        /// under <paramref name="name"/> (the name itself where it holds none).
+        /// </summary>
+        protected LocalizedEnumeration(int value, string name, ResourceManager resourceManager, Image image)
+            : base(value, name)
+        {
+            this.resourceManager = resourceManager;
+            localizedName = resourceManager?.GetString(name) ?? name;
+            Image = image;
+        }
+
+        /// <summary>
+        /// Gets the image shown with the value, if any.
+        /// </summary>
+        public Image Image { get; }
 
         /// <summary>
         /// Gets the string representation of the instance.

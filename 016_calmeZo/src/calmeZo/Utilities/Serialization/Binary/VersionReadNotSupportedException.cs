@@ -7,11 +7,14 @@ namespace calmeZo.Utilities.Serialization.Binary
     /// </summary>
     public class VersionReadNotSupportedException : Exception
     {
-        /// <summary>
-        /// Both fields are read by the Message property but assigned by no code shown.
-        /// </summary>
         private readonly string _objectName;
         private readonly string _version;
+
+        public VersionReadNotSupportedException(string version, string objectName)
+        {
+            _version = version;
+            _objectName = objectName;
+        }
 
         /// <summary>
         /// VersionRead

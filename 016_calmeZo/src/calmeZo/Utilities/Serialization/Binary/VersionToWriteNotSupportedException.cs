@@ -7,10 +7,15 @@ namespace calmeZo.Utilities.Serialization.Binary
     /// </summary>
     public class VersionToWriteNotSupportedException : Exception
     {
-        /// <summary>
-        /// No code shown assigns this field, so the message keeps whatever value it has by default.
-        /// </summary>
         private readonly string _versionToRead;
+
+        /// <summary>
+        /// The writers pass themselves: the message names what could not be written.
+        /// </summary>
+        public VersionToWriteNotSupportedException(object versionToWrite)
+        {
+            _versionToRead = versionToWrite?.ToString();
+        }
 
         /// <summary>
         /// Message
