@@ -14,7 +14,7 @@ namespace Licensing
         {
             if (allowExceptions)
             {
-                throw new LicenseException(type, instance);
+                throw new LicenseException(type);
             }
             return null;
         }
