@@ -1,0 +1,107 @@
+// Stand-in for the DevComponents library, written from its callers: the SuperGrid collections. Adding an
+// element makes the owner its parent; a change lays the grid out again.
+using System.Collections.Generic;
+using System.Collections.ObjectModel;
+using System.Linq;
+
+namespace DevComponents.DotNetBar.SuperGrid
+{
+    public abstract class GridElementCollection<T> : Collection<T> where T : GridElement
+    {
+        private readonly GridElement _owner;
+
+        protected GridElementCollection(GridElement owner) { _owner = owner; }
+
+        protected GridElement Owner => _owner;
+
+        protected override void InsertItem(int index, T item)
+        {
+            if (_owner != null) item.Parent = _owner;
+            base.InsertItem(index, item);
+            Changed();
+        }
+
+        protected override void SetItem(int index, T item)
+        {
+            if (_owner != null) item.Parent = _owner;
+            base.SetItem(index, item);
+            Changed();
+        }
+
+        protected override void RemoveItem(int index)
+        {
+            if (_owner != null && ReferenceEquals(this[index].Parent, _owner)) this[index].Parent = null;
+            base.RemoveItem(index);
+            Changed();
+        }
+
+        protected override void ClearItems()
+        {
+            if (_owner != null)
+                foreach (var item in this) if (ReferenceEquals(item.Parent, _owner)) item.Parent = null;
+            base.ClearItems();
+            Changed();
+        }
+
+        protected virtual void Changed() => _owner?.InvalidateLayout();
+
+        public void AddRange(IEnumerable<T> items)
+        {
+            foreach (var item in items.ToList()) Add(item);
+        }
+    }
+
+    /// <summary>The rows of a panel or of a row.</summary>
+    public class GridItemsCollection : GridElementCollection<GridElement>
+    {
+        internal GridItemsCollection(GridElement owner) : base(owner) { }
+    }
+
+    public class GridCellCollection : GridElementCollection<GridCell>
+    {
+        internal GridCellCollection(GridElement owner) : base(owner) { }
+
+        /// <summary>The cell of the column with this name.</summary>
+        public GridCell this[string columnName]
+        {
+            get
+            {
+                var col = (Owner as GridRow)?.GridPanel?.Columns[columnName];
+                return col == null || col.ColumnIndex >= Count ? null : this[col.ColumnIndex];
+            }
+        }
+    }
+
+    public class GridColumnCollection : GridElementCollection<GridColumn>
+    {
+        internal GridColumnCollection(GridPanel owner) : base(owner) { }
+
+        /// <summary>The column with this name (or, failing that, bound to this property).</summary>
+        public GridColumn this[string name] =>
+            this.FirstOrDefault(c => c.Name == name) ?? this.FirstOrDefault(c => c.DataPropertyName == name);
+
+        public int GetDisplayIndex(GridColumn column) => IndexOf(column);
+        public int GetDisplayIndex(int index) => index;
+
+        public GridColumn FirstVisibleColumn => this.FirstOrDefault(c => c.Visible);
+        public GridColumn LastVisibleColumn => this.LastOrDefault(c => c.Visible);
+
+        protected override void Changed()
+        {
+            // Cells of bound rows follow the columns; they are made again for the new set.
+            if (Owner is GridPanel p)
+                foreach (var r in p.RowList.OfType<GridRow>())
+                    if (r.DataItem != null) r.ClearCells();
+            base.Changed();
+        }
+    }
+
+    public class GroupHeaderCollection : Collection<ColumnGroupHeader> { }
+
+    /// <summary>Rows, columns or cells that are selected.</summary>
+    public class SelectedElementCollection : List<GridElement>
+    {
+        public SelectedElementCollection() { }
+        public SelectedElementCollection(int capacity) : base(capacity) { }
+    }
+}
