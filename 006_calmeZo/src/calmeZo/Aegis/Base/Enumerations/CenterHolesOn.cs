@@ -1,5 +1,6 @@
 using System.Resources;
 using calmeZo.GlobalResources;
+using Localizable = calmeZo.GlobalResources.Localizable;
 using System.Drawing;
 
 namespace calmeZo.Aegis.Base.Enumerations
@@ -15,11 +16,19 @@ namespace calmeZo.Aegis.Base.Enumerations
     // ReferenceLine
     private partial class ReferenceLineOption : CenterHolesOn
     {
+      public ReferenceLineOption()
+        : base(0, nameof(Localizable.Common.str_Closest_to_Reference_Line), Localizable.Common.ResourceManager)
+      {
+      }
     }
 
     // LowestDelay
     private partial class LowestDelayOption : CenterHolesOn
     {
+      public LowestDelayOption()
+        : base(1, nameof(Localizable.Common.str_Lowest_Delay), Localizable.Common.ResourceManager)
+      {
+      }
     }
 
     /// <summary>

@@ -1,5 +1,6 @@
 using System.Resources;
 using calmeZo.GlobalResources;
+using Localizable = calmeZo.GlobalResources.Localizable;
 using System.Drawing;
 
 namespace calmeZo.Aegis.Base.Enumerations
@@ -15,11 +16,19 @@ namespace calmeZo.Aegis.Base.Enumerations
     // Ascending
     private partial class AscendingOrder : SortOrder
     {
+      public AscendingOrder()
+        : base(0, nameof(Localizable.Common.str_Ascending), Localizable.Common.ResourceManager)
+      {
+      }
     }
 
     // Descending
     private partial class DescendingOrder : SortOrder
     {
+      public DescendingOrder()
+        : base(1, nameof(Localizable.Common.str_Descending), Localizable.Common.ResourceManager)
+      {
+      }
     }
 
     /// <summary>

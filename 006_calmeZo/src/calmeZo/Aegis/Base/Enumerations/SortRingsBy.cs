@@ -1,5 +1,6 @@
 using System.Resources;
 using calmeZo.GlobalResources;
+using Localizable = calmeZo.GlobalResources.Localizable;
 using System.Drawing;
 
 namespace calmeZo.Aegis.Base.Enumerations
@@ -15,11 +16,19 @@ namespace calmeZo.Aegis.Base.Enumerations
     // DistanceFromStartOfReferenceLine
     private partial class DistanceOrder : SortRingsBy
     {
+      public DistanceOrder()
+        : base(0, nameof(Localizable.Common.str_Distance_from_start_of_reference_line), Localizable.Common.ResourceManager)
+      {
+      }
     }
 
     // RingName
     private partial class RingNameOrder : SortRingsBy
     {
+      public RingNameOrder()
+        : base(1, nameof(Localizable.Common.str_Ring_Name), Localizable.Common.ResourceManager)
+      {
+      }
     }
 
     /// <summary>

@@ -16,5 +16,10 @@ namespace calmeZo.Aegis.Base.Exceptions
     /// </summary>
     public readonly string ReleaseName;
     #endregion
+
+    public NewerReleaseOfAegisException(string releaseName)
+    {
+      ReleaseName = releaseName;
+    }
   }
 }

@@ -1,4 +1,6 @@
 using calmeZo.GlobalResources;
+using Localizable = calmeZo.GlobalResources.Localizable;
+using Nonlocalizable = calmeZo.GlobalResources.Nonlocalizable;
 using System;
 
 namespace calmeZo.Aegis.Base.Versions

@@ -4,6 +4,7 @@ namespace calmeZo.Aegis.Base.Versions
   using System.Collections.Generic;
   using System.Linq;
   using calmeZo.Aegis.Base.Exceptions;
+  using Version = calmeZo.Aegis.Base.Version;
 
   /// <summary>
   /// Contains a collection of Aegis releases.
