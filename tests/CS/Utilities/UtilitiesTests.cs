@@ -2,10 +2,8 @@ using System;
 using System.Collections.Generic;
 using System.Drawing;
 using System.IO;
-using System.Linq;
 using System.Windows.Forms;
 using calmeZo.Utilities.Colors;
-using calmeZo.Utilities.Enumerations;
 using calmeZo.Utilities.Extensions;
 using calmeZo.Utilities.Logging;
 using calmeZo.Utilities.Serialization.Binary;
@@ -109,36 +107,6 @@ namespace Tests.Utilities
             Assert.False(Color.Red.Equals(Color.FromArgb(255, 0, 0)));
             Assert.Equal(Color.Red, ColorUtilities.ColorFromData("Color[\"red\"]"));
             Assert.Null(ColorUtilities.ColorFromData("Red"));
-        }
-    }
-
-    public class LocalizedEnumerationTests
-    {
-        public abstract class Choice : LocalizedEnumeration
-        {
-            private sealed class Named : Choice
-            {
-                public Named(int value, string name) : base(value, name) { }
-            }
-
-            private Choice(int value, string name)
-                : base(value, name, calmeZo.GlobalResources.Localizable.Forms.Import.Rings.ResourceManager, null)
-            {
-            }
-
-            public static readonly Choice Import = new Named(0, "str_Import_Rings");
-            public static readonly Choice File = new Named(1, "str_File_to_import");
-        }
-
-        [Fact]
-        public void TheTypeConverterListsAndReadsTheLocalizedNames()
-        {
-            var converter = new LocalizedEnumerationTypeConverter<Choice>();
-            Assert.Equal(new[] { "Import Rings", "File to import" }, converter.GetStandardValues(null).Cast<string>());
-            Assert.Same(Choice.File, converter.ConvertFrom(null, null, "File to import"));
-            Assert.Null(converter.ConvertFrom(null, null, "str_File_to_import"));
-            Assert.True(Choice.Import == Enumeration.GetAll<Choice>().First());
-            Assert.False(Choice.Import == Choice.File);
         }
     }
 

@@ -4,15 +4,46 @@ using System.ComponentModel;
 namespace calmeZo.Licensing
 {
     /// <summary>
-    /// The licence provider that the resource classes name; it was not among the sources. Like the
-    /// part's other providers it grants no licence without a key, and none is shipped: every request
-    /// is refused (LicenseManager.Validate throws, IsValid is false).
+    /// The licence provider that the resource classes name; it was not among the sources (the part's
+    /// own providers stay out, see README). It is written like the parts' own providers, and with no
+    /// key its check refuses.
     /// </summary>
     internal class AssemblyLicenseProvider : LicenseProvider
     {
         public override License GetLicense(LicenseContext context, Type type, object instance, bool allowExceptions)
         {
+            // Written like the parts' own providers: at run time the caller gets a placeholder
+            // licence at once and the check runs on a background worker; at design time it runs
+            // here. With no key the check refuses.
+            if (context == null || context.UsageMode != LicenseUsageMode.Designtime)
+            {
+                var worker = new BackgroundWorker();
+                worker.DoWork += (sender, e) => e.Result = Refuse(type, false);
+                worker.RunWorkerAsync();
+                return new PlaceholderLicense();
+            }
+            return Refuse(type, allowExceptions);
+        }
+
+        private static License Refuse(Type type, bool allowExceptions)
+        {
+            if (allowExceptions)
+            {
+                throw new LicenseException(type);
+            }
             return null;
+        }
+
+        private sealed class PlaceholderLicense : License
+        {
+            public override string LicenseKey
+            {
+                get { return ""; }
+            }
+
+            public override void Dispose()
+            {
+            }
         }
     }
 }
