@@ -83,5 +83,9 @@ namespace DevComponents.DotNetBar
         public byte BackgroundImageAlpha { get; set; } = 255;
         public bool WordWrap { get; set; }
         public Font Font { get; set; }
+        public int MarginTop { get; set; }
+        public int MarginBottom { get; set; }
+        public int MarginLeft { get; set; }
+        public int MarginRight { get; set; }
     }
 }

@@ -1,0 +1,349 @@
+// Stand-in for the DevComponents library, written from its callers: labels, buttons and panels of DotNetBar.
+// Each derives from the matching Windows Forms control and does its work; styles only hold their values.
+using System;
+using System.ComponentModel;
+using System.Drawing;
+using System.Windows.Forms;
+
+namespace DevComponents.DotNetBar
+{
+    /// <summary>A label.</summary>
+    public class LabelX : Label
+    {
+        public LabelX() { }
+        public ElementStyle BackgroundStyle { get; } = new ElementStyle();
+        public eDotNetBarStyle Style { get; set; }
+        public StringAlignment TextAlignment
+        {
+            get => TextAlign == ContentAlignment.MiddleCenter ? StringAlignment.Center : TextAlign == ContentAlignment.MiddleRight ? StringAlignment.Far : StringAlignment.Near;
+            set => TextAlign = value == StringAlignment.Center ? ContentAlignment.MiddleCenter : value == StringAlignment.Far ? ContentAlignment.MiddleRight : ContentAlignment.MiddleLeft;
+        }
+        public bool WordWrap { get; set; }
+        public bool FontBold { get => Font.Bold; set => Font = new Font(Font, value ? Font.Style | FontStyle.Bold : Font.Style & ~FontStyle.Bold); }
+        public int PaddingLeft { get => Padding.Left; set => Padding = new Padding(value, Padding.Top, Padding.Right, Padding.Bottom); }
+        public int PaddingRight { get => Padding.Right; set => Padding = new Padding(Padding.Left, Padding.Top, value, Padding.Bottom); }
+        public int PaddingTop { get => Padding.Top; set => Padding = new Padding(Padding.Left, value, Padding.Right, Padding.Bottom); }
+        public int PaddingBottom { get => Padding.Bottom; set => Padding = new Padding(Padding.Left, Padding.Top, Padding.Right, value); }
+        public StringAlignment TextLineAlignment { get; set; } = StringAlignment.Center;
+        public eImagePosition ImagePosition { get; set; }
+        public int ImageTextSpacing { get; set; }
+        public bool VerticalTextTopUp { get; set; }
+        public event MarkupLinkClickEventHandler MarkupLinkClick;
+        protected virtual void OnMarkupLinkClick(MarkupLinkClickEventArgs e) { MarkupLinkClick?.Invoke(this, e); }
+    }
+
+    public delegate void MarkupLinkClickEventHandler(object sender, MarkupLinkClickEventArgs e);
+
+    public class MarkupLinkClickEventArgs : EventArgs
+    {
+        public MarkupLinkClickEventArgs(string name, string href) { Name = name; HRef = href; }
+        public string Name { get; }
+        public string HRef { get; }
+    }
+
+    /// <summary>A push button.</summary>
+    public class ButtonX : Button
+    {
+        public ButtonX() { }
+        public eButtonColor ColorTable { get; set; }
+        public eDotNetBarStyle Style { get; set; }
+        public eImagePosition ImagePosition { get; set; }
+        public eButtonTextAlignment TextAlignment { get; set; }
+        public bool Checked { get; set; }
+        public ElementStyle BackgroundStyle { get; } = new ElementStyle();
+        public virtual string Tooltip { get; set; }
+        public ShapeDescriptor Shape { get; set; }
+        public bool FocusCuesEnabled { get; set; } = true;
+        public Size ImageFixedSize { get; set; }
+        public int ImageTextSpacing { get; set; }
+        public bool SplitButton { get; set; }
+        public bool AutoExpandOnClick { get; set; }
+        public Color SymbolColor { get; set; }
+        public float SymbolSize { get; set; }
+        public SubItemsCollection SubItems { get; } = new SubItemsCollection((BaseItem)null);
+        private bool expanded;
+        private ContextMenuStrip menu;
+
+        /// <summary>Whether the drop-down of the sub items is open.</summary>
+        public bool Expanded
+        {
+            get => expanded;
+            set
+            {
+                if (expanded == value) return;
+                expanded = value;
+                if (value)
+                {
+                    menu = new ContextMenuStrip();
+                    PopupOpen?.Invoke(this, EventArgs.Empty);
+                    BaseItem.Fill(menu.Items, SubItems, true);
+                    menu.Closed += (s, e) => { expanded = false; PopupClose?.Invoke(this, EventArgs.Empty); };
+                    menu.Show(this, new Point(0, Height));
+                }
+                else menu?.Close();
+            }
+        }
+
+        public event EventHandler PopupOpen;
+        public event EventHandler PopupClose;
+
+        protected override void OnClick(EventArgs e)
+        {
+            if (SubItems.Count > 0 && (AutoExpandOnClick || SplitButton)) Expanded = true;
+            base.OnClick(e);
+        }
+    }
+
+    /// <summary>The shape of a button.</summary>
+    public class ShapeDescriptor
+    {
+    }
+
+    /// <summary>A rounded rectangle shape.</summary>
+    public class RoundRectangleShapeDescriptor : ShapeDescriptor
+    {
+        public RoundRectangleShapeDescriptor() { }
+        public RoundRectangleShapeDescriptor(int cornerSize) { TopLeft = TopRight = BottomLeft = BottomRight = cornerSize; }
+        public int TopLeft { get; set; }
+        public int TopRight { get; set; }
+        public int BottomLeft { get; set; }
+        public int BottomRight { get; set; }
+    }
+
+    /// <summary>A panel that shows its text.</summary>
+    public class PanelEx : Panel
+    {
+        public PanelEx() { SetStyle(ControlStyles.ResizeRedraw, true); }
+        public ItemStyle Style { get; } = new ItemStyle();
+        public ItemStyle StyleMouseDown { get; } = new ItemStyle();
+        public ItemStyle StyleMouseOver { get; } = new ItemStyle();
+        public eDotNetBarStyle ColorSchemeStyle { get; set; }
+        public Color CanvasColor { get; set; }
+        public Color DisabledBackColor { get; set; }
+        public eScrollBarAppearance ScrollBarAppearance { get; set; }
+        public bool TextDockConstrained { get; set; } = true;
+
+        [Browsable(true)]
+        public override string Text { get => base.Text; set { base.Text = value; Invalidate(); } }
+
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            if (string.IsNullOrEmpty(Text)) return;
+            using (var f = new StringFormat { Alignment = Style.Alignment, LineAlignment = Style.LineAlignment })
+            using (var b = new SolidBrush(Style.ForeColor.Color.IsEmpty ? ForeColor : Style.ForeColor.Color))
+                e.Graphics.DrawString(Text, Font, b, ClientRectangle, f);
+        }
+    }
+
+    /// <summary>A panel with a title bar that expands and collapses it.</summary>
+    public class ExpandablePanel : PanelEx
+    {
+        private readonly Label title = new Label { Dock = DockStyle.Top, Height = 26, TextAlign = ContentAlignment.MiddleLeft };
+        private bool expanded = true;
+        private int expandedHeight;
+
+        public ExpandablePanel()
+        {
+            Controls.Add(title);
+            title.Click += (s, e) => { if (ExpandOnTitleClick) Expanded = !Expanded; };
+        }
+        public ItemStyle TitleStyle { get; } = new ItemStyle();
+        public ItemStyle TitleStyleMouseOver { get; } = new ItemStyle();
+        public string TitleText { get => title.Text; set => title.Text = value; }
+        public int TitleHeight { get => title.Height; set => title.Height = value; }
+        public bool ExpandOnTitleClick { get; set; }
+        public int AnimationTime { get; set; }
+        public bool ExpandButtonVisible { get; set; } = true;
+        public bool HideControlsWhenCollapsed { get; set; }
+        public eCollapseDirection CollapseDirection { get; set; }
+        public bool Expanded
+        {
+            get => expanded;
+            set
+            {
+                if (expanded == value) return;
+                var e = new ExpandedChangeEventArgs(eEventSource.Code, value);
+                ExpandedChanging?.Invoke(this, e);
+                if (e.Cancel) return;
+                expanded = value;
+                if (!value) { expandedHeight = Height; Height = title.Height; }
+                else if (expandedHeight > 0) Height = expandedHeight;
+                if (HideControlsWhenCollapsed)
+                    foreach (Control c in Controls) if (c != title) c.Visible = value;
+                ExpandedChanged?.Invoke(this, e);
+            }
+        }
+        public event ExpandChangeEventHandler ExpandedChanging;
+        public event ExpandChangeEventHandler ExpandedChanged;
+    }
+
+    public delegate void ExpandChangeEventHandler(object sender, ExpandedChangeEventArgs e);
+
+    public class ExpandedChangeEventArgs : EventArgs
+    {
+        public ExpandedChangeEventArgs(eEventSource source, bool newExpandedValue) { EventSource = source; NewExpandedValue = newExpandedValue; }
+        public eEventSource EventSource { get; }
+        public bool NewExpandedValue { get; }
+        public bool Cancel { get; set; }
+    }
+
+    /// <summary>A splitter that can collapse the control it sizes.</summary>
+    public class ExpandableSplitter : Splitter
+    {
+        private bool expanded = true;
+        public Control ExpandableControl { get; set; }
+        public eSplitterStyle Style { get; set; }
+        public bool ExpandActionDoubleClick { get; set; }
+        public Color BackColor2 { get; set; }
+        public eColorSchemePart BackColorSchemePart { get; set; }
+        public eColorSchemePart BackColor2SchemePart { get; set; }
+        public Color ExpandFillColor { get; set; }
+        public eColorSchemePart ExpandFillColorSchemePart { get; set; }
+        public Color ExpandLineColor { get; set; }
+        public eColorSchemePart ExpandLineColorSchemePart { get; set; }
+        public Color GripDarkColor { get; set; }
+        public eColorSchemePart GripDarkColorSchemePart { get; set; }
+        public Color GripLightColor { get; set; }
+        public eColorSchemePart GripLightColorSchemePart { get; set; }
+        public Color HotBackColor { get; set; }
+        public Color HotBackColor2 { get; set; }
+        public eColorSchemePart HotBackColorSchemePart { get; set; }
+        public eColorSchemePart HotBackColor2SchemePart { get; set; }
+        public Color HotExpandFillColor { get; set; }
+        public eColorSchemePart HotExpandFillColorSchemePart { get; set; }
+        public Color HotExpandLineColor { get; set; }
+        public eColorSchemePart HotExpandLineColorSchemePart { get; set; }
+        public Color HotGripDarkColor { get; set; }
+        public eColorSchemePart HotGripDarkColorSchemePart { get; set; }
+        public Color HotGripLightColor { get; set; }
+        public eColorSchemePart HotGripLightColorSchemePart { get; set; }
+
+        protected override void OnDoubleClick(EventArgs e)
+        {
+            if (ExpandActionDoubleClick) Expanded = !Expanded;
+            base.OnDoubleClick(e);
+        }
+        public bool Expanded
+        {
+            get => expanded;
+            set
+            {
+                if (expanded == value) return;
+                expanded = value;
+                if (ExpandableControl != null) ExpandableControl.Visible = value;
+                ExpandedChanged?.Invoke(this, new ExpandedChangeEventArgs(eEventSource.Code, value));
+            }
+        }
+        public event ExpandChangeEventHandler ExpandedChanged;
+    }
+}
+
+namespace DevComponents.DotNetBar.Controls
+{
+    /// <summary>A panel with a title (a group box).</summary>
+    public class GroupPanel : GroupBox
+    {
+        public GroupPanel() { }
+        public ElementStyle Style { get; } = new ElementStyle();
+        public ElementStyle StyleMouseDown { get; } = new ElementStyle();
+        public ElementStyle StyleMouseOver { get; } = new ElementStyle();
+        public eDotNetBarStyle ColorSchemeStyle { get; set; }
+        public Color CanvasColor { get; set; }
+        public bool DrawTitleBox { get; set; } = true;
+        public Color DisabledBackColor { get; set; }
+        public bool IsShadowEnabled { get; set; }
+    }
+
+    /// <summary>A text box.</summary>
+    public class TextBoxX : TextBox
+    {
+        public TextBoxX() { }
+        public ElementStyle Border { get; } = new ElementStyle();
+        public string WatermarkText { get; set; }
+        public bool WatermarkEnabled { get; set; } = true;
+        public Color WatermarkColor { get; set; }
+        public Font WatermarkFont { get; set; }
+        public eWatermarkBehavior WatermarkBehavior { get; set; }
+        public Color DisabledBackColor { get; set; }
+        public bool PreventEnterBeep { get; set; }
+        public bool AutoSelectAll { get; set; }
+        public bool IsEnterInputKey { get; set; }
+        public Editors.InputButtonSettings ButtonCustom { get; } = new Editors.InputButtonSettings();
+        public Editors.InputButtonSettings ButtonCustom2 { get; } = new Editors.InputButtonSettings();
+
+        protected override bool IsInputKey(Keys keyData) => (IsEnterInputKey && keyData == Keys.Enter) || base.IsInputKey(keyData);
+
+        protected override void OnEnter(EventArgs e)
+        {
+            base.OnEnter(e);
+            if (AutoSelectAll) SelectAll();
+        }
+    }
+
+    public enum eWatermarkBehavior { HideOnFocus, HideNonEmpty }
+
+    /// <summary>A check box, or a radio button when its style says so.</summary>
+    public class CheckBoxX : CheckBox
+    {
+        public CheckBoxX() { }
+        public ElementStyle BackgroundStyle { get; } = new ElementStyle();
+        public eDotNetBarStyle Style { get; set; }
+        public eCheckBoxStyle CheckBoxStyle { get; set; }
+        public eCheckBoxPosition CheckBoxPosition { get; set; }
+        public object CheckValue { get; set; }
+        public object CheckValueChecked { get; set; } = "Y";
+        public object CheckValueUnchecked { get; set; } = "N";
+        public object CheckValueIndeterminate { get; set; }
+        public bool FocusCuesEnabled { get; set; } = true;
+        public Size CheckSignSize { get; set; }
+        public event CheckBoxXChangeEventHandler CheckedChangedEx;
+
+        protected override void OnCheckedChanged(EventArgs e)
+        {
+            // a radio-button style box unchecks the other radio-button boxes beside it
+            if (Checked && CheckBoxStyle == eCheckBoxStyle.RadioButton && Parent != null)
+                foreach (Control c in Parent.Controls)
+                    if (c != this && c is CheckBoxX x && x.CheckBoxStyle == eCheckBoxStyle.RadioButton) x.Checked = false;
+            base.OnCheckedChanged(e);
+            CheckedChangedEx?.Invoke(this, new CheckBoxXChangeEventArgs(null, this, eEventSource.Code));
+        }
+
+        protected override void OnClick(EventArgs e)
+        {
+            // a checked radio-button style box stays checked when clicked
+            if (CheckBoxStyle == eCheckBoxStyle.RadioButton && Checked && AutoCheck)
+            {
+                AutoCheck = false; base.OnClick(e); AutoCheck = true;
+            }
+            else base.OnClick(e);
+        }
+    }
+
+    /// <summary>A combo box.</summary>
+    public class ComboBoxEx : ComboBox
+    {
+        public ComboBoxEx() { }
+        public eDotNetBarStyle Style { get; set; }
+        public string WatermarkText { get; set; }
+        public bool WatermarkEnabled { get; set; } = true;
+        public Color DisabledBackColor { get; set; }
+        public Color DisabledForeColor { get; set; }
+        public bool FocusHighlightEnabled { get; set; }
+        public bool RenderBorder { get; set; }
+        public bool FocusCuesEnabled { get; set; } = true;
+        public bool PopupCloseButtonVisible { get; set; }
+    }
+
+    public delegate void CheckBoxXChangeEventHandler(object sender, CheckBoxXChangeEventArgs e);
+
+    public class CheckBoxXChangeEventArgs : EventArgs
+    {
+        public CheckBoxXChangeEventArgs(CheckBoxX oldChecked, CheckBoxX newChecked, eEventSource source)
+        { OldChecked = oldChecked; NewChecked = newChecked; EventSource = source; }
+        public CheckBoxX OldChecked { get; }
+        public CheckBoxX NewChecked { get; }
+        public eEventSource EventSource { get; }
+        public bool Cancel { get; set; }
+    }
+}

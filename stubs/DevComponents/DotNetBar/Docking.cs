@@ -1,0 +1,229 @@
+// Stand-in for the DevComponents library, written from its callers: docking. A manager keeps the bars of a form;
+// a dock site is a docked panel that shows the bars docked to it; a bar laid out as a dock container shows its
+// dock container items as tabs over the selected item's control.
+using System;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Drawing;
+using System.Windows.Forms;
+
+namespace DevComponents.DotNetBar
+{
+    /// <summary>A tab of a docked bar, showing its control.</summary>
+    public class DockContainerItem : BaseItem
+    {
+        private Control control;
+        public DockContainerItem() { }
+        public DockContainerItem(string name) : base(name) { }
+        public DockContainerItem(string name, string text) : base(name, text) { }
+
+        public Control Control
+        {
+            get => control;
+            set { control = value; (RootOwner() as Bar)?.ShowSelectedDockItem(); }
+        }
+        public eDockContainerClose CanClose { get; set; }
+        public Size MinimumSize { get; set; }
+        public bool Selected
+        {
+            get => RootOwner() is Bar b && b.SelectedDockContainerItem == this;
+            set { if (value && RootOwner() is Bar b) b.SelectedDockContainerItem = this; }
+        }
+
+        internal override IEnumerable<ToolStripItem> CreateViews(bool inMenu)
+        {
+            View = new ToolStripButton();
+            View.Click += (s, e) => { Selected = true; OnClick(EventArgs.Empty); };
+            UpdateView(View);
+            yield return View;
+        }
+
+        internal override void UpdateView(ToolStripItem v)
+        {
+            base.UpdateView(v);
+            ((ToolStripButton)v).Checked = Selected;
+        }
+    }
+
+    /// <summary>The panel a dock container item shows.</summary>
+    public class PanelDockContainer : PanelControl
+    {
+        public DockContainerItem DockContainerItem { get; set; }
+    }
+
+    /// <summary>The documents area of a dock site.</summary>
+    public class DocumentDockContainer
+    {
+        public DocumentDockContainer() { }
+        public DocumentDockContainer(DocumentBaseContainer[] documents, eOrientation orientation)
+        {
+            Documents.AddRange(documents); Orientation = orientation;
+        }
+        public List<DocumentBaseContainer> Documents { get; } = new List<DocumentBaseContainer>();
+        public eOrientation Orientation { get; set; }
+    }
+
+    public class DocumentBaseContainer
+    {
+    }
+
+    /// <summary>A bar placed in a document container.</summary>
+    public class DocumentBarContainer : DocumentBaseContainer
+    {
+        public DocumentBarContainer(Bar bar, int width, int height) { Bar = bar; }
+        public Bar Bar { get; }
+    }
+
+    /// <summary>A panel docked to a side of the form, showing the bars docked to it.</summary>
+    public class DockSite : Panel
+    {
+        public DockSite() { }
+        public DocumentDockContainer DocumentDockContainer { get; set; }
+        public DocumentDockUIManager GetDocumentUIManager() => new DocumentDockUIManager(this);
+    }
+
+    /// <summary>Docks bars to a dock site.</summary>
+    public class DocumentDockUIManager
+    {
+        private readonly DockSite site;
+        public DocumentDockUIManager(DockSite site) { this.site = site; }
+
+        public void Dock(Bar bar)
+        {
+            bar.Dock = site.Controls.Count == 0 || site.Dock == DockStyle.Fill ? DockStyle.Fill
+                : site.Dock == DockStyle.Left || site.Dock == DockStyle.Right ? DockStyle.Top : DockStyle.Left;
+            site.Controls.Add(bar);
+            bar.BringToFront();
+            bar.DockedSite = site;
+            if (site.Dock != DockStyle.Fill && site.Dock != DockStyle.None)
+            {
+                if (site.Dock == DockStyle.Left || site.Dock == DockStyle.Right) site.Width = Math.Max(site.Width, Math.Max(bar.Width, 200));
+                else site.Height = Math.Max(site.Height, Math.Max(bar.Height, 150));
+            }
+        }
+    }
+
+    public class BarStateChangedEventArgs : EventArgs
+    {
+        public BarStateChangedEventArgs(Bar bar, eBarStateChange state) { Bar = bar; AffectedState = state; }
+        public Bar Bar { get; }
+        public eBarStateChange AffectedState { get; }
+    }
+
+    public class DockTabClosingEventArgs : EventArgs
+    {
+        public DockTabClosingEventArgs(DockContainerItem item, eEventSource source) { DockContainerItem = item; Source = source; }
+        public DockContainerItem DockContainerItem { get; }
+        public eEventSource Source { get; }
+        public bool Cancel { get; set; }
+        public bool RemoveDockTab { get; set; }
+    }
+
+    public class DockTabChangeEventArgs : EventArgs
+    {
+        public DockTabChangeEventArgs(BaseItem oldTab, BaseItem newTab) { OldTab = oldTab; NewTab = newTab; }
+        public BaseItem OldTab { get; }
+        public BaseItem NewTab { get; }
+        public bool Cancel { get; set; }
+    }
+
+    public class ActiveDockContainerChangedEventArgs : EventArgs
+    {
+        public ActiveDockContainerChangedEventArgs(BaseItem item, bool isActive) { Item = item; IsActive = isActive; }
+        public BaseItem Item { get; }
+        public bool IsActive { get; }
+    }
+
+    public delegate void DockTabClosingEventHandler(object sender, DockTabClosingEventArgs e);
+    public delegate void DockTabChangeEventHandler(object sender, DockTabChangeEventArgs e);
+    public delegate void ActiveDockContainerChangedEventHandler(object sender, ActiveDockContainerChangedEventArgs e);
+
+    /// <summary>The bars of a form, and the dock sites they dock to.</summary>
+    public class DotNetBarManager : Component
+    {
+        private Form parentForm;
+
+        public DotNetBarManager() { }
+        public DotNetBarManager(IContainer container) : this() { container?.Add(this); }
+
+        public List<Bar> Bars { get; } = new List<Bar>();
+        public DockSite LeftDockSite { get; set; }
+        public DockSite RightDockSite { get; set; }
+        public DockSite TopDockSite { get; set; }
+        public DockSite BottomDockSite { get; set; }
+        public DockSite FillDockSite { get; set; }
+        public DockSite ToolbarLeftDockSite { get; set; }
+        public DockSite ToolbarRightDockSite { get; set; }
+        public DockSite ToolbarTopDockSite { get; set; }
+        public DockSite ToolbarBottomDockSite { get; set; }
+        public Form ParentForm { get => parentForm; set => parentForm = value; }
+        public bool AutoDispatchShortcuts { get; set; } = true;
+        public bool UseGlobalColorScheme { get; set; }
+        public ColorScheme ColorScheme { get; } = new ColorScheme();
+        public eDotNetBarStyle Style { get; set; }
+        public string LicenseKey { get; set; }
+        public string LayoutDefinition { get; set; }
+        public DockContainerItem ActiveDockContainerItem { get; private set; }
+
+        public event ActiveDockContainerChangedEventHandler ActiveDockContainerChanged;
+        public event DockTabChangeEventHandler DockTabChange;
+        public event DockTabClosingEventHandler DockTabClosing;
+        public event EventHandler<BarStateChangedEventArgs> BarStateChanged;
+
+        protected virtual void OnBarStateChanged(BarStateChangedEventArgs e) { BarStateChanged?.Invoke(this, e); }
+
+        /// <summary>Docks a bar to the site of the side given; None leaves it floating on a form of its own.</summary>
+        public void Dock(Bar bar, eDockSide side)
+        {
+            if (!Bars.Contains(bar)) Bars.Add(bar);
+            bar.Manager = this;
+            DockSite site = side == eDockSide.Left ? LeftDockSite : side == eDockSide.Right ? RightDockSite
+                : side == eDockSide.Top ? TopDockSite : side == eDockSide.Bottom ? BottomDockSite
+                : side == eDockSide.Document ? FillDockSite : null;
+            if (site != null) { site.GetDocumentUIManager().Dock(bar); bar.DockSide = side; return; }
+            var f = new Form { Text = bar.Text, Owner = ParentForm, ShowInTaskbar = false, FormBorderStyle = FormBorderStyle.SizableToolWindow };
+            bar.Dock = DockStyle.Fill;
+            f.Controls.Add(bar);
+            bar.DockedSite = null;
+            bar.DockSide = eDockSide.None;
+            f.Show();
+            OnBarStateChanged(new BarStateChangedEventArgs(bar, eBarStateChange.BarUndocked));
+        }
+
+        public void RemoveBar(Bar bar)
+        {
+            Bars.Remove(bar);
+            bar.Parent?.Controls.Remove(bar);
+        }
+
+        /// <summary>The bar that holds the item, if any.</summary>
+        public Bar GetItemBar(BaseItem item)
+        {
+            foreach (var b in Bars) if (b.Items.Contains(item)) return b;
+            return null;
+        }
+
+        internal void RaiseDockTabChange(Bar bar, DockTabChangeEventArgs e)
+        {
+            DockTabChange?.Invoke(bar, e);
+            if (e.NewTab is DockContainerItem d) ActiveDockContainerItem = d;
+            ActiveDockContainerChanged?.Invoke(this, new ActiveDockContainerChangedEventArgs(e.NewTab, true));
+        }
+
+        internal void RaiseDockTabClosing(Bar bar, DockTabClosingEventArgs e) { DockTabClosing?.Invoke(bar, e); }
+    }
+
+    /// <summary>Colours of bars and menus.</summary>
+    public class ColorScheme
+    {
+        public ColorScheme() { }
+        public ColorScheme(eDotNetBarStyle style) { }
+        public Color ItemText { get; set; } = SystemColors.ControlText;
+        public Color ItemHotText { get; set; } = SystemColors.ControlText;
+        public Color DockSiteBackColor { get; set; } = SystemColors.Control;
+        public Color TabBackground { get; set; } = SystemColors.Control;
+        public int ItemExpandedBackgroundGradientAngle { get; set; } = 90;
+        public ePredefinedColorScheme PredefinedColorScheme { get; set; }
+        public bool CustomizeBackground { get; set; }
+    }
+}

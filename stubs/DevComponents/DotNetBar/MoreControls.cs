@@ -1,0 +1,539 @@
+// Stand-in for the DevComponents library, written from its callers: other DotNetBar controls (switch button,
+// progress bar, wizard, navigation pane, list box, colour pickers, property grid...). Each derives from the
+// matching Windows Forms control and does its work; styles only hold their values.
+using System;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Drawing;
+using System.Windows.Forms;
+
+namespace DevComponents.DotNetBar.Controls
+{
+    /// <summary>An on/off switch: a check box whose Value is its checked state.</summary>
+    public class SwitchButton : CheckBox
+    {
+        public SwitchButton() { Appearance = Appearance.Button; TextAlign = ContentAlignment.MiddleCenter; UpdateText(); }
+        public ElementStyle BackgroundStyle { get; } = new ElementStyle();
+        public eDotNetBarStyle Style { get; set; }
+        public bool FocusCuesEnabled { get; set; } = true;
+        public bool IsReadOnly { get => !AutoCheck; set => AutoCheck = !value; }
+        public string OnText { get; set; } = "ON";
+        public string OffText { get; set; } = "OFF";
+        public bool Value { get => Checked; set => Checked = value; }
+        public object ValueObject { get => Checked; set => Checked = value != null && Convert.ToBoolean(value); }
+        public event EventHandler ValueChanged;
+
+        protected override void OnCheckedChanged(EventArgs e)
+        {
+            base.OnCheckedChanged(e);
+            UpdateText();
+            ValueChanged?.Invoke(this, e);
+        }
+
+        private void UpdateText() { Text = Checked ? OnText : OffText; }
+    }
+
+    /// <summary>A progress bar that may show a text.</summary>
+    public class ProgressBarX : ProgressBar
+    {
+        public ElementStyle BackgroundStyle { get; } = new ElementStyle();
+        public new eDotNetBarStyle Style { get; set; }
+        public bool FocusCuesEnabled { get; set; } = true;
+        public bool TextVisible { get; set; }
+        public eProgressItemType ProgressType
+        {
+            get => base.Style == ProgressBarStyle.Marquee ? eProgressItemType.Marquee : eProgressItemType.Standard;
+            set => base.Style = value == eProgressItemType.Marquee ? ProgressBarStyle.Marquee : ProgressBarStyle.Blocks;
+        }
+        [Browsable(true)] public override string Text { get => base.Text; set => base.Text = value; }
+    }
+
+    /// <summary>A line drawn across the control.</summary>
+    public class Line : Control
+    {
+        public Line() { SetStyle(ControlStyles.ResizeRedraw | ControlStyles.SupportsTransparentBackColor, true); }
+        public bool VerticalLine { get; set; }
+        public int Thickness { get; set; } = 1;
+
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            using (var p = new Pen(ForeColor, Thickness))
+                if (VerticalLine) e.Graphics.DrawLine(p, Width / 2, 0, Width / 2, Height);
+                else e.Graphics.DrawLine(p, 0, Height / 2, Width, Height / 2);
+        }
+    }
+
+    /// <summary>An image.</summary>
+    public class ReflectionImage : PictureBox
+    {
+        public ElementStyle BackgroundStyle { get; } = new ElementStyle();
+        public bool ReflectionEnabled { get; set; }
+    }
+
+    /// <summary>A label.</summary>
+    public class ReflectionLabel : Label
+    {
+        public ElementStyle BackgroundStyle { get; } = new ElementStyle();
+    }
+
+    /// <summary>A rich text box.</summary>
+    public class RichTextBoxEx : RichTextBox
+    {
+        public ElementStyle BackgroundStyle { get; } = new ElementStyle();
+        public RichTextBox RichTextBox => this;
+    }
+
+    /// <summary>A list view.</summary>
+    public class ListViewEx : ListView
+    {
+        public ElementStyle Border { get; } = new ElementStyle();
+        public Color DisabledBackColor { get; set; }
+    }
+
+    /// <summary>A slider.</summary>
+    public class Slider : TrackBar
+    {
+        public Slider() { TickStyle = TickStyle.None; }
+        public ElementStyle BackgroundStyle { get; } = new ElementStyle();
+        public eDotNetBarStyle Style { get; set; }
+        public bool FocusCuesEnabled { get; set; } = true;
+        public bool LabelVisible { get; set; } = true;
+        public new int Value { get => base.Value; set => base.Value = Math.Max(Minimum, Math.Min(Maximum, value)); }
+    }
+
+    /// <summary>A text box with a drop-down control below it.</summary>
+    public class TextBoxDropDown : TextBox
+    {
+        private ToolStripDropDown dropDown;
+        public ElementStyle BackgroundStyle { get; } = new ElementStyle();
+        public eDotNetBarStyle Style { get; set; }
+        public Control DropDownControl { get; set; }
+        public SubItemsCollection DropDownItems { get; } = new SubItemsCollection((BaseItem)null);
+        public Editors.InputButtonSettings ButtonDropDown { get; } = new Editors.InputButtonSettings();
+
+        /// <summary>Shows the drop-down control (or items) below the text box.</summary>
+        public void ShowDropDown()
+        {
+            dropDown = new ToolStripDropDown();
+            if (DropDownControl != null) dropDown.Items.Add(new ToolStripControlHost(DropDownControl));
+            else BaseItem.Fill(dropDown.Items, DropDownItems, true);
+            dropDown.Show(this, new Point(0, Height));
+        }
+
+        public void CloseDropDown() { dropDown?.Close(); }
+    }
+
+    /// <summary>A busy indicator: a marquee progress bar.</summary>
+    public class CircularProgress : ProgressBar
+    {
+        public CircularProgress() { base.Style = ProgressBarStyle.Marquee; MarqueeAnimationSpeed = 0; }
+        public ElementStyle BackgroundStyle { get; } = new ElementStyle();
+        public new eDotNetBarStyle Style { get; set; }
+        public bool FocusCuesEnabled { get; set; } = true;
+        public bool IsRunning { get => MarqueeAnimationSpeed > 0; set => MarqueeAnimationSpeed = value ? 100 : 0; }
+    }
+}
+
+namespace DevComponents.DotNetBar
+{
+    /// <summary>A wizard: pages shown one at a time, with Back, Next, Finish, Cancel and Help buttons.</summary>
+    public class Wizard : Control
+    {
+        private readonly Panel pageArea = new Panel { Dock = DockStyle.Fill };
+        private readonly FlowLayoutPanel footer = new FlowLayoutPanel { Dock = DockStyle.Bottom, Height = 36, FlowDirection = FlowDirection.RightToLeft };
+        private readonly Button back = new Button { Text = "< Back" }, next = new Button { Text = "Next >" },
+            finish = new Button { Text = "Finish" }, cancel = new Button { Text = "Cancel" }, help = new Button { Text = "Help" };
+        private WizardPage selected;
+
+        public Wizard()
+        {
+            back.Text = LocalizationKeys.Localize("WizardBackButton", back.Text);
+            next.Text = LocalizationKeys.Localize("WizardNextButton", next.Text);
+            finish.Text = LocalizationKeys.Localize("WizardFinishButton", finish.Text);
+            cancel.Text = LocalizationKeys.Localize("WizardCancelButton", cancel.Text);
+            help.Text = LocalizationKeys.Localize("WizardHelpButton", help.Text);
+            footer.Controls.AddRange(new Control[] { cancel, finish, next, back, help });
+            Controls.Add(pageArea);
+            Controls.Add(footer);
+            WizardPages = new WizardPageCollection(this);
+            back.Click += (s, e) => Navigate(-1, eWizardPageChangeSource.BackButton);
+            next.Click += (s, e) => Navigate(1, eWizardPageChangeSource.NextButton);
+            finish.Click += (s, e) => FinishButtonClick?.Invoke(this, new CancelEventArgs());
+            cancel.Click += (s, e) => CancelButtonClick?.Invoke(this, new CancelEventArgs());
+            help.Click += (s, e) => HelpButtonClick?.Invoke(this, new CancelEventArgs());
+        }
+
+        public WizardPageCollection WizardPages { get; }
+        public string LicenseKey { get; set; }
+        public ElementStyle HeaderStyle { get; } = new ElementStyle();
+        public ElementStyle FooterStyle { get; } = new ElementStyle();
+        public Font HeaderCaptionFont { get; set; }
+        public Font HeaderDescriptionFont { get; set; }
+        public int HeaderDescriptionIndent { get; set; }
+        public Button NextButtonControl => next;
+        public Button BackButtonControl => back;
+        public Button FinishButtonControl => finish;
+        public Button CancelButtonControl => cancel;
+        public Button HelpButtonControl => help;
+
+        public event WizardCancelPageChangeEventHandler WizardPageChanging;
+        public event WizardPageChangeEventHandler WizardPageChanged;
+        public event CancelEventHandler FinishButtonClick;
+        public event CancelEventHandler CancelButtonClick;
+        public event CancelEventHandler HelpButtonClick;
+
+        public WizardPage SelectedPage
+        {
+            get => selected;
+            set => Select(value, eWizardPageChangeSource.Code);
+        }
+
+        public int SelectedPageIndex
+        {
+            get => selected == null ? -1 : WizardPages.IndexOf(selected);
+            set => SelectedPage = value >= 0 && value < WizardPages.Count ? WizardPages[value] : null;
+        }
+
+        private void Navigate(int step, eWizardPageChangeSource source)
+        {
+            int i = SelectedPageIndex + step;
+            if (i >= 0 && i < WizardPages.Count) Select(WizardPages[i], source);
+        }
+
+        private void Select(WizardPage page, eWizardPageChangeSource source)
+        {
+            if (page == selected) return;
+            var old = selected;
+            var e = new WizardCancelPageChangeEventArgs(page, old, source);
+            WizardPageChanging?.Invoke(this, e);
+            if (e.Cancel) return;
+            page = e.NewPage;
+            selected = page;
+            foreach (var p in WizardPages) p.Visible = p == page;
+            UpdateButtons();
+            WizardPageChanged?.Invoke(this, new WizardPageChangeEventArgs(page, old, source));
+        }
+
+        internal void PageAdded(WizardPage page)
+        {
+            page.Dock = DockStyle.Fill;
+            pageArea.Controls.Add(page);
+            page.Visible = false;
+            if (selected == null) Select(page, eWizardPageChangeSource.Code);
+        }
+
+        /// <summary>Shows the buttons as the selected page sets them.</summary>
+        internal void UpdateButtons()
+        {
+            var p = selected;
+            if (p == null) return;
+            int i = SelectedPageIndex;
+            back.Visible = p.BackButtonVisible != eWizardButtonState.False;
+            back.Enabled = p.BackButtonEnabled == eWizardButtonState.Auto ? i > 0 : p.BackButtonEnabled == eWizardButtonState.True;
+            next.Visible = p.NextButtonVisible != eWizardButtonState.False;
+            next.Enabled = p.NextButtonEnabled == eWizardButtonState.Auto ? i < WizardPages.Count - 1 : p.NextButtonEnabled == eWizardButtonState.True;
+            finish.Visible = p.FinishButtonVisible != eWizardButtonState.False;
+            finish.Enabled = p.FinishButtonEnabled == eWizardButtonState.Auto ? i == WizardPages.Count - 1 : p.FinishButtonEnabled == eWizardButtonState.True;
+            cancel.Visible = p.CancelButtonVisible != eWizardButtonState.False;
+            cancel.Enabled = p.CancelButtonEnabled != eWizardButtonState.False;
+            help.Visible = p.HelpButtonVisible != eWizardButtonState.False;
+            help.Enabled = p.HelpButtonEnabled != eWizardButtonState.False;
+        }
+    }
+
+    public class WizardPageCollection : System.Collections.ObjectModel.Collection<WizardPage>
+    {
+        private readonly Wizard owner;
+        internal WizardPageCollection(Wizard owner) { this.owner = owner; }
+        public void AddRange(WizardPage[] pages) { foreach (var p in pages) Add(p); }
+        protected override void InsertItem(int index, WizardPage item)
+        {
+            base.InsertItem(index, item);
+            item.Wizard = owner;
+            owner.PageAdded(item);
+        }
+    }
+
+    /// <summary>A page of a wizard; its button states say which buttons show and are enabled.</summary>
+    public class WizardPage : PanelControl
+    {
+        private eWizardButtonState backEnabled, backVisible, nextEnabled, nextVisible, finishEnabled, finishVisible,
+            cancelEnabled, cancelVisible, helpEnabled, helpVisible;
+
+        internal Wizard Wizard;
+        public bool AntiAlias { get; set; }
+        public bool InteriorPage { get; set; } = true;
+        public string PageTitle { get; set; }
+        public string PageDescription { get; set; }
+        public eDotNetBarStyle ColorSchemeStyle { get; set; }
+        public eWizardButtonState BackButtonEnabled { get => backEnabled; set { backEnabled = value; Wizard?.UpdateButtons(); } }
+        public eWizardButtonState BackButtonVisible { get => backVisible; set { backVisible = value; Wizard?.UpdateButtons(); } }
+        public eWizardButtonState NextButtonEnabled { get => nextEnabled; set { nextEnabled = value; Wizard?.UpdateButtons(); } }
+        public eWizardButtonState NextButtonVisible { get => nextVisible; set { nextVisible = value; Wizard?.UpdateButtons(); } }
+        public eWizardButtonState FinishButtonEnabled { get => finishEnabled; set { finishEnabled = value; Wizard?.UpdateButtons(); } }
+        public eWizardButtonState FinishButtonVisible { get => finishVisible; set { finishVisible = value; Wizard?.UpdateButtons(); } }
+        public eWizardButtonState CancelButtonEnabled { get => cancelEnabled; set { cancelEnabled = value; Wizard?.UpdateButtons(); } }
+        public eWizardButtonState CancelButtonVisible { get => cancelVisible; set { cancelVisible = value; Wizard?.UpdateButtons(); } }
+        public eWizardButtonState HelpButtonEnabled { get => helpEnabled; set { helpEnabled = value; Wizard?.UpdateButtons(); } }
+        public eWizardButtonState HelpButtonVisible { get => helpVisible; set { helpVisible = value; Wizard?.UpdateButtons(); } }
+    }
+
+    public delegate void WizardCancelPageChangeEventHandler(object sender, WizardCancelPageChangeEventArgs e);
+    public delegate void WizardPageChangeEventHandler(object sender, WizardPageChangeEventArgs e);
+
+    public class WizardPageChangeEventArgs : EventArgs
+    {
+        public WizardPageChangeEventArgs(WizardPage newPage, WizardPage oldPage, eWizardPageChangeSource source)
+        { NewPage = newPage; OldPage = oldPage; PageChangeSource = source; }
+        public WizardPage NewPage { get; set; }
+        public WizardPage OldPage { get; }
+        public eWizardPageChangeSource PageChangeSource { get; }
+    }
+
+    public class WizardCancelPageChangeEventArgs : WizardPageChangeEventArgs
+    {
+        public WizardCancelPageChangeEventArgs(WizardPage newPage, WizardPage oldPage, eWizardPageChangeSource source) : base(newPage, oldPage, source) { }
+        public bool Cancel { get; set; }
+    }
+
+    /// <summary>A navigation pane: buttons at the bottom that select the panel shown above them.</summary>
+    public class NavigationPane : TabHostControl
+    {
+        public NavigationPane() { TabAlignment = eTabStripAlignment.Bottom; Controls.Add(TitlePanel); }
+        public PanelEx TitlePanel { get; } = new PanelEx { Dock = DockStyle.Top, Height = 24 };
+        public eDotNetBarStyle Style { get; set; }
+        public int NavigationBarHeight { get; set; }
+        public int ItemPaddingTop { get; set; }
+        public int ItemPaddingBottom { get; set; }
+    }
+
+    /// <summary>A panel of a navigation pane.</summary>
+    public class NavigationPanePanel : PanelEx
+    {
+        public BaseItem ParentItem { get; set; }
+    }
+
+    /// <summary>A side bar of panels.</summary>
+    public class SideBar : Panel
+    {
+        public eSideBarStyle Style { get; set; }
+        public SideBarPanelItem ExpandedPanel { get; set; }
+    }
+
+    public enum eSideBarStyle { Office2007Blue }
+
+    public class SideBarPanelItem : BaseItem
+    {
+    }
+
+    /// <summary>A list box of items, which may show check boxes.</summary>
+    public class ListBoxAdv : CheckedListBox
+    {
+        public ElementStyle BackgroundStyle { get; } = new ElementStyle();
+        public eDotNetBarStyle Style { get; set; }
+        public string LicenseKey { get; set; }
+        public bool FadeEffect { get; set; }
+        public bool DragDropSupport { get; set; }
+        public bool ContainerControlProcessDialogKey { get; set; }
+        public string CheckStateMember { get; set; }
+        public bool CheckBoxesVisible { get => CheckOnClick; set => CheckOnClick = value; }
+    }
+
+    /// <summary>An item of a list box.</summary>
+    public class ListBoxItem : BaseItem
+    {
+        public CheckState CheckState { get; set; }
+        public bool IsSelected { get; private set; }
+        public void SetIsSelected(bool value, eEventSource source) { IsSelected = value; }
+        public override string ToString() => Text;
+    }
+
+    /// <summary>A button that picks a colour from a colour dialog.</summary>
+    public class ColorPickerButton : ButtonX
+    {
+        private Color selected;
+        public Color SelectedColor
+        {
+            get => selected;
+            set { if (selected == value) return; selected = value; SelectedColorChanged?.Invoke(this, EventArgs.Empty); }
+        }
+        public event EventHandler SelectedColorChanged;
+
+        /// <summary>Shows the colour dialog; the colour picked becomes the selected colour.</summary>
+        public void DisplayMoreColorsDialog()
+        {
+            using (var d = new ColorDialog { Color = SelectedColor, FullOpen = true })
+                if (d.ShowDialog(FindForm()) == DialogResult.OK) SelectedColor = d.Color;
+        }
+
+        protected override void OnClick(EventArgs e)
+        {
+            base.OnClick(e);
+            DisplayMoreColorsDialog();
+        }
+    }
+
+    /// <summary>A button item that picks a colour from a colour dialog.</summary>
+    public class ColorPickerDropDown : ButtonItem
+    {
+        private Color selected;
+        public Color SelectedColor
+        {
+            get => selected;
+            set { if (selected == value) return; selected = value; SelectedColorChanged?.Invoke(this, EventArgs.Empty); }
+        }
+        public event EventHandler SelectedColorChanged;
+
+        protected override void OnClick(EventArgs e)
+        {
+            base.OnClick(e);
+            using (var d = new ColorDialog { Color = SelectedColor, FullOpen = true })
+                if (d.ShowDialog() == DialogResult.OK) SelectedColor = d.Color;
+        }
+    }
+
+    /// <summary>A property grid showing the properties of the selected object.</summary>
+    public class AdvPropertyGrid : PropertyGrid
+    {
+        public Color GridLinesColor { get; set; }
+        public AdvPropertyGridLocalization SystemText { get; } = new AdvPropertyGridLocalization();
+        public List<PropertySettings> PropertySettings { get; } = new List<PropertySettings>();
+    }
+
+    public class AdvPropertyGridLocalization
+    {
+        public string ErrorSettingPropertyValueTooltip { get; set; }
+    }
+
+    /// <summary>How a property grid shows one property.</summary>
+    public class PropertySettings
+    {
+        public PropertySettings() { }
+        public PropertySettings(string propertyName) { PropertyName = propertyName; }
+        public string PropertyName { get; set; }
+        public string DisplayName { get; set; }
+        public string Category { get; set; }
+        public string Description { get; set; }
+        public bool Visible { get; set; } = true;
+        public bool ReadOnly { get; set; }
+    }
+
+    public class PropertyValueListEventArgs : EventArgs
+    {
+        public PropertyValueListEventArgs(string propertyName) { PropertyName = propertyName; }
+        public string PropertyName { get; }
+        public List<string> ValueList { get; set; }
+        public bool IsListValue { get; set; }
+        public bool Handled { get; set; }
+    }
+
+    public class ConvertValueEventArgs : EventArgs
+    {
+        public ConvertValueEventArgs(string propertyName, object typedValue, string stringValue)
+        { PropertyName = propertyName; TypedValue = typedValue; StringValue = stringValue; }
+        public string PropertyName { get; }
+        public object TypedValue { get; set; }
+        public string StringValue { get; set; }
+        public bool IsConverted { get; set; }
+    }
+
+    /// <summary>A document that shows in a tab.</summary>
+    public interface ITabbedDocument
+    {
+    }
+
+    public enum eButtonDisplay { Always, OnFocus, NotEmpty }
+    public enum eButtonPosition { Left, Right }
+
+    /// <summary>The licence provider of the library's controls. No key exists for the stand-in: it refuses.</summary>
+    public class DotNetBarLicenseProvider : LicenseProvider
+    {
+        public override License GetLicense(LicenseContext context, Type type, object instance, bool allowExceptions)
+        {
+            if (allowExceptions) throw new LicenseException(type, instance);
+            return null;
+        }
+    }
+
+    /// <summary>The licence provider of the library's tooltips. No key exists for the stand-in: it refuses.</summary>
+    public class DotNetBarSuperTooltipLicenseProvider : DotNetBarLicenseProvider
+    {
+    }
+
+    /// <summary>Settings of the whole library.</summary>
+    public static class BarUtilities
+    {
+        public static bool UseGenericDefaultStringFormat { get; set; }
+    }
+
+    /// <summary>Localizes the library's own strings through its handlers.</summary>
+    public static class LocalizationKeys
+    {
+        public static event LocalizeStringEventHandler LocalizeString;
+        internal static string Localize(string key, string text)
+        {
+            var e = new LocalizeEventArgs(key, text);
+            LocalizeString?.Invoke(null, e);
+            return e.Handled ? e.LocalizedValue : text;
+        }
+    }
+
+    public delegate void LocalizeStringEventHandler(object sender, LocalizeEventArgs e);
+
+    public class LocalizeEventArgs : EventArgs
+    {
+        public LocalizeEventArgs(string key, string value) { Key = key; LocalizedValue = value; }
+        public string Key { get; }
+        public string LocalizedValue { get; set; }
+        public bool Handled { get; set; }
+    }
+
+    /// <summary>Short messages shown over a control for a few seconds.</summary>
+    public static class ToastNotification
+    {
+        private static readonly Dictionary<int, Form> open = new Dictionary<int, Form>();
+        private static int nextId;
+        public static Color ToastForeColor { get; set; } = Color.White;
+        public static Color ToastBackColor { get; set; } = Color.FromArgb(64, 64, 64);
+
+        public static int Show(Control parent, string message, Image image = null, int timeoutInterval = 3000)
+        {
+            var f = new Form
+            {
+                FormBorderStyle = FormBorderStyle.None, ShowInTaskbar = false, StartPosition = FormStartPosition.Manual,
+                BackColor = ToastBackColor, AutoSize = true, AutoSizeMode = AutoSizeMode.GrowAndShrink, TopMost = true
+            };
+            f.Controls.Add(new Label { Text = message, ForeColor = ToastForeColor, AutoSize = true, Padding = new Padding(10) });
+            if (parent != null)
+            {
+                var p = parent.PointToScreen(Point.Empty);
+                f.Location = new Point(p.X + parent.Width / 3, p.Y + parent.Height / 2);
+            }
+            int id = ++nextId;
+            open[id] = f;
+            var t = new Timer { Interval = Math.Max(1, timeoutInterval) };
+            t.Tick += (s, e) => { t.Dispose(); Close(id); };
+            f.Show();
+            if (timeoutInterval > 0) t.Start();
+            return id;
+        }
+
+        public static int Show(Control parent, string message, Icon icon) => Show(parent, message, icon?.ToBitmap());
+
+        public static void Close(int id)
+        {
+            if (open.TryGetValue(id, out var f)) { open.Remove(id); f.Close(); }
+        }
+    }
+}
+
+namespace DevComponents.DotNetBar.Ribbon
+{
+    /// <summary>The client area of a ribbon form.</summary>
+    public class RibbonClientPanel : PanelControl
+    {
+        public Color CanvasColor { get; set; }
+        public eDotNetBarStyle ColorSchemeStyle { get; set; }
+    }
+}
