@@ -42,37 +42,43 @@ struct BoundingSphere
     }
 
 
+    private static double DistanceSquared(Point3D p1, Point3D p2)
+    {
+        double distance = Point3D.Distance(p1, p2);
+        return distance * distance;
+    }
+
     public static BoundingSphere FromVectors(IEnumerable<Vector3D> source)
     {
         double sphereRadius;
         Point3D sphereCenter;
-        Point3D maxValue = Point3D.MaxValue;
+        Point3D maxValue = new Point3D(double.MaxValue, double.MaxValue, double.MaxValue);
         Point3D minZ = maxValue;
         Point3D minY = maxValue;
         Point3D minX = maxValue;
-        Point3D minValue = Point3D.MinValue;
+        Point3D minValue = new Point3D(double.MinValue, double.MinValue, double.MinValue);
         Point3D maxZ = minValue;
         Point3D maxY = minValue;
         Point3D maxX = minValue;
         foreach (Vector3D item in source)
         {
             if (item.X < minX.X)
-                minX = item.AsPoint;
+                minX = item;
             if (item.X > maxX.X)
-                maxX = item.AsPoint;
+                maxX = item;
             if (item.Y < minY.Y)
-                minY = item.AsPoint;
+                minY = item;
             if (item.Y > maxY.Y)
-                maxY = item.AsPoint;
+                maxY = item;
             if (item.Z < minZ.Z)
-                minZ = item.AsPoint;
+                minZ = item;
             if (item.Z > maxZ.Z)
-                maxZ = item.AsPoint;
+                maxZ = item;
         }
         // Squared spans between extreme points choose the widest axis pair for the initial sphere.
-        double spanX = Point3D.DistanceSquared(maxX, minX);
-        double spanY = Point3D.DistanceSquared(maxY, minY);
-        double spanZ = Point3D.DistanceSquared(maxZ, minZ);
+        double spanX = DistanceSquared(maxX, minX);
+        double spanY = DistanceSquared(maxY, minY);
+        double spanZ = DistanceSquared(maxZ, minZ);
         Point3D low = minX;
         Point3D high = maxX;
         double maxSpan = spanX;
@@ -89,11 +95,11 @@ struct BoundingSphere
             high = maxZ;
         }
         sphereCenter = (low + high) * 0.5;
-        double radiusSquared = Point3D.DistanceSquared(high, sphereCenter);
+        double radiusSquared = DistanceSquared(high, sphereCenter);
         sphereRadius = Math.Sqrt(radiusSquared);
         foreach (Vector3D item in source)
         {
-            double distanceSquared = Point3D.DistanceSquared(item.AsPoint, sphereCenter);
+            double distanceSquared = DistanceSquared(item, sphereCenter);
             // A point outside the sphere grows it just enough to touch the point, and the center
             // shifts toward that point.
             if (distanceSquared > radiusSquared)
