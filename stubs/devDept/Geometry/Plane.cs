@@ -68,8 +68,6 @@ namespace devDept.Geometry
                     _m[r, c] = matrix[r, c];
         }
 
-        public double this[int row, int column] => _m[row, column];
-
         internal static Transformation Translation(double dx, double dy, double dz) =>
             new Transformation(new double[,] { { 1, 0, 0, dx }, { 0, 1, 0, dy }, { 0, 0, 1, dz }, { 0, 0, 0, 1 } });
 
@@ -94,7 +92,7 @@ namespace devDept.Geometry
             + _m[0, 2] * (_m[1, 0] * _m[2, 1] - _m[1, 1] * _m[2, 0]) < 0;
 
         /// <summary>The transformation that applies b first, then a.</summary>
-        public static Transformation operator *(Transformation a, Transformation b)
+        internal static Transformation Multiply(Transformation a, Transformation b)
         {
             var m = new double[4, 4];
             for (int r = 0; r < 4; r++)
@@ -127,7 +125,7 @@ namespace devDept.Geometry
         /// </summary>
         public Quaternion(double pitch, double roll, double yaw)
         {
-            var q = Axis(0, roll) * Axis(1, pitch) * Axis(2, yaw);
+            var q = Multiply(Multiply(Axis(0, roll), Axis(1, pitch)), Axis(2, yaw));
             X = q.X;
             Y = q.Y;
             Z = q.Z;
@@ -152,7 +150,7 @@ namespace devDept.Geometry
             return true;
         }
 
-        public static Quaternion operator *(Quaternion a, Quaternion b) => new Quaternion(
+        private static Quaternion Multiply(Quaternion a, Quaternion b) => new Quaternion(
             a.W * b.X + a.X * b.W + a.Y * b.Z - a.Z * b.Y,
             a.W * b.Y - a.X * b.Z + a.Y * b.W + a.Z * b.X,
             a.W * b.Z + a.X * b.Y - a.Y * b.X + a.Z * b.W,
@@ -161,7 +159,7 @@ namespace devDept.Geometry
         /// <summary>v turned by this rotation.</summary>
         internal Vector3D Rotate(Point3D v)
         {
-            var r = this * new Quaternion(v.X, v.Y, v.Z, 0) * Conjugate();
+            var r = Multiply(Multiply(this, new Quaternion(v.X, v.Y, v.Z, 0)), Conjugate());
             return new Vector3D(r.X, r.Y, r.Z);
         }
 

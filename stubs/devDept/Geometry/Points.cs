@@ -80,12 +80,10 @@ namespace devDept.Geometry
             return Math.Sqrt(dx * dx + dy * dy + dz * dz);
         }
 
-        public double DistanceTo(Point3D other) => Distance(this, other);
-
         /// <summary>Sends the point to the renderer as a vertex (the stand-in renders nothing).</summary>
         public void DrawGL() => OpenGL.gl.Vertex3d(X, Y, Z);
 
-        public Point3D Clone() => new Point3D(X, Y, Z);
+        internal Point3D Clone() => new Point3D(X, Y, Z);
 
         /// <summary>A screen point taken as its X and Y.</summary>
         public static implicit operator Point2D(Point3D p) => new Point2D(p.X, p.Y);

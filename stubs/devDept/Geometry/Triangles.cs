@@ -18,10 +18,10 @@ namespace devDept.Geometry
             V3 = v3;
         }
 
-        public virtual IndexTriangle Clone() => (IndexTriangle)MemberwiseClone();
+        internal IndexTriangle Clone() => (IndexTriangle)MemberwiseClone();
 
         /// <summary>Turns the triangle over (swaps two vertices).</summary>
-        public void Flip()
+        internal void Flip()
         {
             int v = V2;
             V2 = V3;

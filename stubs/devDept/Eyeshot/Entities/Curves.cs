@@ -127,8 +127,6 @@ namespace devDept.Eyeshot.Entities
             Radius = radius;
         }
 
-        public Point3D Center => Plane.Origin;
-
         /// <summary>Points round the circle no further apart than length, the last one repeating the first.</summary>
         public Point3D[] GetPointsByLength(double length)
         {
@@ -187,8 +185,6 @@ namespace devDept.Eyeshot.Entities
             TextLocation = textLocation;
             TextHeight = textHeight;
         }
-
-        public double Value => Point3D.Distance(ExtLine1, ExtLine2);
 
         public override void TransformBy(Transformation t)
         {
@@ -249,7 +245,7 @@ namespace devDept.Eyeshot.Entities
             BlockName = blockName;
         }
 
-        public override void TransformBy(Transformation t) => Transformation = t * Transformation;
+        public override void TransformBy(Transformation t) => Transformation = Transformation.Multiply(t, Transformation);
 
         internal override void CopyGeometry() { }
 

@@ -123,7 +123,7 @@ namespace devDept.Eyeshot.Translators
                 var block = Workspace.Blocks.Find(reference.BlockName);
                 if (block == null) yield break;
                 foreach (var child in block.Entities)
-                    foreach (var m in Meshes(child, placement * reference.Transformation))
+                    foreach (var m in Meshes(child, Transformation.Multiply(placement, reference.Transformation)))
                         yield return m;
             }
         }
