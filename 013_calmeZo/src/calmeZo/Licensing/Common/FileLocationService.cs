@@ -34,7 +34,7 @@ public static class FileLocationService
 			// deleted folder is recreated on next read.
 			get
 			{
-				var folder = Path.Combine(_commonApplicationDataFolder, Resources.calmeZoFolder);
+				var folder = Path.Combine(_commonApplicationDataFolder, Properties.Resources.calmeZoFolder);
 				EnsureFolderExists(folder);
 				return folder;
 			}
@@ -50,7 +50,7 @@ public static class FileLocationService
 		{
 			get
 			{
-				var folder = Path.Combine(_applicationDataFolder, Resources.calmeZoFolder);
+				var folder = Path.Combine(_applicationDataFolder, Properties.Resources.calmeZoFolder);
 				EnsureFolderExists(folder);
 				return folder;
 			}
@@ -68,7 +68,7 @@ public static class FileLocationService
 			// on the way down.
 			get
 			{
-				var folder = Path.Combine(calmeZoUserFolder, Resources.AegisFolder);
+				var folder = Path.Combine(calmeZoUserFolder, Properties.Resources.AegisFolder);
 				EnsureFolderExists(folder);
 				return folder;
 			}
@@ -84,7 +84,7 @@ public static class FileLocationService
 		{
 			get
 			{
-				var folder = Path.Combine(calmeZoAppDataFolder, Resources.LicensingFolder);
+				var folder = Path.Combine(calmeZoAppDataFolder, Properties.Resources.LicensingFolder);
 				EnsureFolderExists(folder);
 				return folder;
 			}
@@ -100,7 +100,7 @@ public static class FileLocationService
 		{
 			get
 			{
-				var folder = Path.Combine(AegisFolder, Resources.LicensingFolder);
+				var folder = Path.Combine(AegisFolder, Properties.Resources.LicensingFolder);
 				EnsureFolderExists(folder);
 				return folder;
 			}
@@ -116,7 +116,7 @@ public static class FileLocationService
 		{
 			get
 			{
-				var folder = Path.Combine(ClientLicensingFolder, Resources.LogsFolder);
+				var folder = Path.Combine(ClientLicensingFolder, Properties.Resources.LogsFolder);
 				EnsureFolderExists(folder);
 				return folder;
 			}
@@ -132,7 +132,7 @@ public static class FileLocationService
 		{
 			get
 			{
-				var folder = Path.Combine(ServerLicensingFolder, Resources.LogsFolder);
+				var folder = Path.Combine(ServerLicensingFolder, Properties.Resources.LogsFolder);
 				EnsureFolderExists(folder);
 				return folder;
 			}
@@ -149,7 +149,7 @@ public static class FileLocationService
 			// Resolves to the same path as ServerLogsFolder.
 			get
 			{
-				var folder = Path.Combine(ServerLicensingFolder, Resources.LogsFolder);
+				var folder = Path.Combine(ServerLicensingFolder, Properties.Resources.LogsFolder);
 				EnsureFolderExists(folder);
 				return folder;
 			}
@@ -165,7 +165,7 @@ public static class FileLocationService
 		{
 			get
 			{
-				var folder = Path.Combine(ClientLicensingFolder, Resources.DatabaseFolder);
+				var folder = Path.Combine(ClientLicensingFolder, Properties.Resources.DatabaseFolder);
 				EnsureFolderExists(folder);
 				return folder;
 			}
@@ -181,7 +181,7 @@ public static class FileLocationService
 		{
 			get
 			{
-				var folder = Path.Combine(ServerLicensingFolder, Resources.DatabaseFolder);
+				var folder = Path.Combine(ServerLicensingFolder, Properties.Resources.DatabaseFolder);
 				EnsureFolderExists(folder);
 				return folder;
 			}
@@ -200,7 +200,7 @@ public static class FileLocationService
 				var folder = ClientDatabaseFolder;
 				// The machine type name is lowercased so the file name stays the same whatever the
 				// enum's casing, e.g. Client gives "client" in the format.
-				var file = string.Format(Resources.LicensingDatabaseFile, MachineType.Client.ToString().ToLowerInvariant());
+				var file = string.Format(Properties.Resources.LicensingDatabaseFile, MachineType.Client.ToString().ToLowerInvariant());
 				return Path.Combine(folder, file);
 			}
 		}
@@ -216,7 +216,7 @@ public static class FileLocationService
 			get
 			{
 				var folder = ServerDatabaseFolder;
-				var file = string.Format(Resources.LicensingDatabaseFile, MachineType.Server.ToString().ToLowerInvariant());
+				var file = string.Format(Properties.Resources.LicensingDatabaseFile, MachineType.Server.ToString().ToLowerInvariant());
 				return Path.Combine(folder, file);
 			}
 		}
@@ -234,7 +234,7 @@ public static class FileLocationService
 				// The settings file sits directly in the licensing folder, not in the database
 				// subfolder.
 				var folder = ClientLicensingFolder;
-				var file = string.Format(Resources.ConfigurationDatabaseFile, MachineType.Client.ToString().ToLowerInvariant());
+				var file = string.Format(Properties.Resources.ConfigurationDatabaseFile, MachineType.Client.ToString().ToLowerInvariant());
 				return Path.Combine(folder, file);
 			}
 		}
@@ -250,7 +250,7 @@ public static class FileLocationService
 			get
 			{
 				var folder = ServerLicensingFolder;
-				var file = string.Format(Resources.ConfigurationDatabaseFile, MachineType.Server.ToString().ToLowerInvariant());
+				var file = string.Format(Properties.Resources.ConfigurationDatabaseFile, MachineType.Server.ToString().ToLowerInvariant());
 				return Path.Combine(folder, file);
 			}
 		}
@@ -272,7 +272,7 @@ public static class FileLocationService
 			{
 				// A folder that cannot be created is only logged, so callers still get the path
 				// and fail later when they use it.
-				Logger.Error(string.Format(Resources.CannotCreateFolder_Error, folder, exception), exception);
+				Logger.Error(string.Format(Properties.Resources.CannotCreateFolder_Error, folder, exception), exception);
 			}
 		}
 

@@ -24,7 +24,7 @@ namespace calmeZo.Licensing.Common.Base
     public class Settings : ISettings, INotifyPropertyChanged, IDisposable
     {
         private ISettingsStorageService _storageService;
-        private readonly ILogger _logger;
+        private readonly ILogger _logger = calmeZo.Utilities.Logging.LogManager.GetLogger<Settings>();
 
         private static Settings _instance;
         private PropertyChangedEventHandler _propertyChanged;

@@ -49,7 +49,7 @@ namespace calmeZo.Licensing.Common.Loggers
 
         public static void ArchiveLogs()
         {
-            if (Settings.Instance.ArchiveLogsOlderThan == ArchiveLogsOlderThan.Never)
+            if (Settings.Instance.ArchiveLogsOlderThan == ArchiveLogsOlderThan.DoNotArchive)
             {
                 return;
             }
@@ -68,7 +68,7 @@ namespace calmeZo.Licensing.Common.Loggers
 
         public static void DeleteArchives()
         {
-            if (Settings.Instance.DeleteArchivesOlderThan == DeleteArchivesOlderThan.Never)
+            if (Settings.Instance.DeleteArchivesOlderThan == DeleteArchivesOlderThan.DoNotArchive)
             {
                 return;
             }

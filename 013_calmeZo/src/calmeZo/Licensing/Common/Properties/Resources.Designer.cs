@@ -62,6 +62,16 @@ namespace calmeZo.Licensing.Common.Properties {
         }
         
         /// <summary>
+        ///   Looks up a localized string similar to The folder {0} could not be created: {1}.
+        /// </summary>
+        public static string CannotCreateFolder_Error {
+            [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
+            get {
+                return ResourceManager.GetString("CannotCreateFolder_Error", resourceCulture);
+            }
+        }
+        
+        /// <summary>
         ///   Looks up a localized string.
         /// </summary>
         public static string ClientTimerTriggerTime {

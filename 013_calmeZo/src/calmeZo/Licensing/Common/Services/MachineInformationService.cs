@@ -1,5 +1,4 @@
 using calmeZo.Licensing.Common.Extensions;
-using calmeZo.Utilities.Cryptography;
 using calmeZo.Utilities.Strings;
 using Microsoft.Win32;
 using System;

@@ -18,6 +18,13 @@ namespace calmeZo.Licensing.Common.Services
         private readonly DataStore _dataStore;
         private readonly IDocumentCollection<Setting> _settings;
 
+        public SettingsStorageService(string databaseFilePath)
+        {
+            _logger = calmeZo.Utilities.Logging.LogManager.GetLogger<SettingsStorageService>();
+            _dataStore = new DataStore(databaseFilePath);
+            _settings = _dataStore.GetCollection<Setting>();
+        }
+
         [MethodImpl(MethodImplOptions.NoInlining)]
         public async void SetValue(string key, string value)
         {
