@@ -70,6 +70,110 @@ namespace DevComponents.AdvTree
         public ElementStyle ColumnStyleNormal { get; set; }
         public eColorSchemeStyle ColorSchemeStyle { get; set; }
         public ImageList ImageList { get; set; }
+        public bool MultiNodeDragDropAllowed { get; set; } = true;
+        public bool MultiNodeDragCountVisible { get; set; } = true;
+        public bool DragDropNodeCopyEnabled { get; set; } = true;
+        public bool SelectionPerCell { get; set; }
+        public bool AllowUserToResizeColumns { get; set; } = true;
+        public bool AllowUserToReorderColumns { get; set; }
+        public ElementStyle CellStyleDefault { get; set; }
+        public ElementStyle CellStyleSelected { get; set; }
+        public ElementStyle CellStyleMouseOver { get; set; }
+        public System.Collections.ObjectModel.Collection<ElementStyle> Styles { get; } = new System.Collections.ObjectModel.Collection<ElementStyle>();
+
+        /// <summary>Whether a selection fills the whole row.</summary>
+        public bool FullRowSelect
+        {
+            get => SelectionBoxStyle == eSelectionStyle.FullRowSelect;
+            set => SelectionBoxStyle = value ? eSelectionStyle.FullRowSelect : eSelectionStyle.HighlightCells;
+        }
+
+        /// <summary>The node whose child nodes the tree shows as its top level (Nothing: the tree's own nodes).</summary>
+        public Node DisplayRootNode { get => _displayRoot; set { _displayRoot = value; Invalidate(); } }
+        private Node _displayRoot;
+
+        private NodeCollection TopNodes => _displayRoot?.Nodes ?? Nodes;
+        private int LevelOf(Node n) => n.Level - (_displayRoot == null ? 0 : _displayRoot.Level + 1);
+
+        // ---------------- data binding ----------------
+
+        private object _dataSource;
+        private string _displayMembers = "";
+
+        /// <summary>A list whose items become the nodes (DataKey holds the item; DisplayMembers give the cells).</summary>
+        public object DataSource
+        {
+            get => _dataSource;
+            set
+            {
+                if (_dataSource is IBindingList old) old.ListChanged -= DataListChanged;
+                _dataSource = value;
+                if (_dataSource is IBindingList bl) bl.ListChanged += DataListChanged;
+                BindNodes();
+            }
+        }
+
+        /// <summary>Comma separated property names: the first gives the node's text, the others its cells.</summary>
+        public string DisplayMembers { get => _displayMembers; set { _displayMembers = value ?? ""; if (_dataSource != null) BindNodes(); } }
+
+        public string ValueMember { get; set; }
+
+        /// <summary>The ValueMember property of the selected node's item.</summary>
+        public object SelectedValue
+        {
+            get
+            {
+                var item = SelectedNode?.DataKey;
+                if (item == null || string.IsNullOrEmpty(ValueMember)) return item;
+                return TypeDescriptor.GetProperties(item).Find(ValueMember, true)?.GetValue(item);
+            }
+        }
+
+        private void DataListChanged(object sender, ListChangedEventArgs e)
+        {
+            if (e.ListChangedType == ListChangedType.ItemChanged) { RefreshBoundNode(e.NewIndex); return; }
+            BindNodes();
+        }
+
+        private string[] Members => _displayMembers.Split(',').Select(m => m.Trim()).Where(m => m.Length > 0).ToArray();
+
+        private void BindNodes()
+        {
+            var list = _dataSource == null ? null : ListBindingHelper.GetList(_dataSource) as System.Collections.IList;
+            BeginUpdate();
+            try
+            {
+                Nodes.Clear();
+                if (list == null) return;
+                var members = Members;
+                if (Columns.Count == 0)
+                    foreach (var m in members.DefaultIfEmpty(""))
+                        Columns.Add(new ColumnHeader(m) { DataFieldName = m });
+                foreach (var item in list)
+                {
+                    var node = new Node { DataKey = item };
+                    for (int i = 1; i < Math.Max(1, members.Length); i++) node.Cells.Add(new Cell());
+                    FillNode(node, item, members);
+                    Nodes.Add(node);
+                }
+            }
+            finally { EndUpdate(); }
+        }
+
+        private void RefreshBoundNode(int index)
+        {
+            var list = ListBindingHelper.GetList(_dataSource) as System.Collections.IList;
+            if (list == null || index < 0 || index >= list.Count || index >= Nodes.Count) return;
+            FillNode(Nodes[index], list[index], Members);
+        }
+
+        private static void FillNode(Node node, object item, string[] members)
+        {
+            if (members.Length == 0) { node.Text = Convert.ToString(item); return; }
+            var props = TypeDescriptor.GetProperties(item);
+            for (int i = 0; i < members.Length && i < node.Cells.Count; i++)
+                node.Cells[i].Text = Convert.ToString(props.Find(members[i], true)?.GetValue(item));
+        }
 
         /// <summary>The node under the mouse and its cell under the mouse.</summary>
         public Node HotNode { get; private set; }
@@ -89,6 +193,8 @@ namespace DevComponents.AdvTree
         // ---------------- events ----------------
 
         public event EventHandler SelectionChanged;
+        public event EventHandler SelectedIndexChanged;
+        private Node _lastSelected;
         public event AdvTreeNodeCancelEventHandler BeforeNodeSelect;
         public event AdvTreeNodeEventHandler AfterNodeSelect;
         public event AdvTreeNodeEventHandler AfterNodeDeselect;
@@ -117,6 +223,8 @@ namespace DevComponents.AdvTree
         protected virtual void OnSelectionChanged(EventArgs e) => SelectionChanged?.Invoke(this, e);
         protected virtual void OnBeforeNodeSelect(AdvTreeNodeCancelEventArgs e) => BeforeNodeSelect?.Invoke(this, e);
         protected virtual void OnAfterNodeSelect(AdvTreeNodeEventArgs e) => AfterNodeSelect?.Invoke(this, e);
+        protected virtual void OnAfterNodeDeselect(AdvTreeNodeEventArgs e) => AfterNodeDeselect?.Invoke(this, e);
+        protected virtual void OnSelectedIndexChanged(EventArgs e) => SelectedIndexChanged?.Invoke(this, e);
         protected virtual void OnBeforeCheck(AdvTreeCellBeforeCheckEventArgs e) => BeforeCheck?.Invoke(this, e);
         protected virtual void OnBeforeCellCheck(Cell cell, AdvTreeCellBeforeCheckEventArgs e) => OnBeforeCheck(e);
         protected virtual void OnAfterCheck(AdvTreeCellEventArgs e)
@@ -133,6 +241,11 @@ namespace DevComponents.AdvTree
             if (_selectionEvents > 0) { _selectionChangedPending = true; return; }
             Invalidate();
             OnSelectionChanged(EventArgs.Empty);
+            if (_lastSelected != SelectedNode)
+            {
+                _lastSelected = SelectedNode;
+                OnSelectedIndexChanged(EventArgs.Empty);
+            }
         }
 
         internal void DoAfterNodeInsert(Node node) { AfterNodeInsert?.Invoke(this, new TreeNodeCollectionEventArgs(eTreeAction.Code, node, node.Parent)); Invalidate(); }
@@ -205,7 +318,7 @@ namespace DevComponents.AdvTree
                 foreach (var n in SelectedNodes.ToList())
                 {
                     SelectedNodes.Remove(n);
-                    AfterNodeDeselect?.Invoke(this, new AdvTreeNodeEventArgs(action, n));
+                    OnAfterNodeDeselect(new AdvTreeNodeEventArgs(action, n));
                 }
                 if (node != null) SelectedNodes.Add(node);
             }
@@ -220,7 +333,7 @@ namespace DevComponents.AdvTree
             if (SelectedNodes.Contains(node))
             {
                 SelectedNodes.Remove(node);
-                AfterNodeDeselect?.Invoke(this, new AdvTreeNodeEventArgs(action, node));
+                OnAfterNodeDeselect(new AdvTreeNodeEventArgs(action, node));
                 return;
             }
             if (MultiSelectRule == eMultiSelectRule.SameParent && SelectedNodes.Count > 0 && SelectedNodes[0].Parent != node.Parent) { SelectNode(node, action); return; }
@@ -243,7 +356,7 @@ namespace DevComponents.AdvTree
         // ---------------- finding ----------------
 
         /// <summary>Every node, depth first.</summary>
-        private IEnumerable<Node> AllNodes(NodeCollection nodes)
+        internal IEnumerable<Node> AllNodes(NodeCollection nodes)
         {
             foreach (var n in nodes)
             {
@@ -277,7 +390,7 @@ namespace DevComponents.AdvTree
         {
             DoLayout();
             var pt = new Point(x - AutoScrollPosition.X, y - AutoScrollPosition.Y);
-            return VisibleNodes(Nodes).FirstOrDefault(n => n.Bounds.Top <= pt.Y && pt.Y < n.Bounds.Bottom);
+            return VisibleNodes(TopNodes).FirstOrDefault(n => n.Bounds.Top <= pt.Y && pt.Y < n.Bounds.Bottom);
         }
 
         public Cell GetCellAt(int x, int y)
@@ -314,12 +427,12 @@ namespace DevComponents.AdvTree
                 x += w;
             }
             int columnsWidth = x;
-            foreach (var node in VisibleNodes(Nodes))
+            foreach (var node in VisibleNodes(TopNodes))
             {
                 int h = RowHeight;
                 var images = node.Cells.Select(c => c.Images.Current(node.Expanded)).Where(i => i != null);
                 if (images.Any()) h = Math.Max(h, images.Max(i => i.Height) + 2);
-                int indent = node.Level * Indent;
+                int indent = LevelOf(node) * Indent;
                 bool expandable = node.ExpandVisibility == eNodeExpandVisibility.Visible || (node.ExpandVisibility == eNodeExpandVisibility.Auto && node.Nodes.Count > 0);
                 node.ExpandPartBounds = expandable && ExpandButtonVisible && ExpandButtonType != eExpandButtonType.None ? new Rectangle(indent, y, ExpandWidth, h) : Rectangle.Empty;
                 int cx = indent + ExpandWidth;
@@ -346,6 +459,27 @@ namespace DevComponents.AdvTree
             }
             var min = new Size(width, y);
             if (AutoScrollMinSize != min) AutoScrollMinSize = min;
+            PlaceHostedControls();
+        }
+
+        /// <summary>Shows each hosted control over its cell while the cell shows, and hides it otherwise.</summary>
+        private void PlaceHostedControls()
+        {
+            var shown = new HashSet<Node>(VisibleNodes(TopNodes));
+            foreach (var node in AllNodes(Nodes))
+                foreach (var cell in node.Cells.Where(c => c.HostedControl != null))
+                {
+                    var c = cell.HostedControl;
+                    if (c.Parent != this) Controls.Add(c);
+                    bool show = shown.Contains(node);
+                    if (show)
+                    {
+                        var b = cell.Bounds;
+                        b.Offset(AutoScrollPosition);
+                        if (c.Bounds != b) c.Bounds = b;
+                    }
+                    if (c.Visible != show) c.Visible = show;
+                }
         }
 
         protected override void OnPaint(PaintEventArgs e)
@@ -356,7 +490,7 @@ namespace DevComponents.AdvTree
             var renderer = NodeDisplay.SystemRenderer ?? new NodeSystemRenderer();
             g.TranslateTransform(AutoScrollPosition.X, AutoScrollPosition.Y);
             int row = 0;
-            foreach (var node in VisibleNodes(Nodes))
+            foreach (var node in VisibleNodes(TopNodes))
             {
                 var style = node.IsSelected && node.StyleSelected != null ? node.StyleSelected
                     : node.IsMouseOver && node.StyleMouseOver != null ? node.StyleMouseOver
@@ -370,7 +504,7 @@ namespace DevComponents.AdvTree
                 foreach (var cell in node.Cells)
                 {
                     if (cell == _editCell) continue;
-                    var cellStyle = node.IsSelected && cell.StyleSelected != null ? cell.StyleSelected : cell.StyleNormal ?? style;
+                    var cellStyle = node.IsSelected && (cell.StyleSelected ?? CellStyleSelected) != null ? cell.StyleSelected ?? CellStyleSelected : cell.StyleNormal ?? style ?? CellStyleDefault;
                     var ce = new NodeCellRendererEventArgs(g, node, node.Bounds, cellStyle, cell)
                     {
                         Font = cellStyle?.Font ?? Font,
@@ -436,7 +570,7 @@ namespace DevComponents.AdvTree
 
         private void SelectRange(Node from, Node to)
         {
-            var list = VisibleNodes(Nodes).ToList();
+            var list = VisibleNodes(TopNodes).ToList();
             int a = list.IndexOf(from), b = list.IndexOf(to);
             if (a < 0 || b < 0) return;
             _selectionEvents++;
@@ -521,7 +655,7 @@ namespace DevComponents.AdvTree
             base.OnKeyDown(e);
             if (e.Handled || _editCell != null) return;
             var node = SelectedNode;
-            var list = VisibleNodes(Nodes).ToList();
+            var list = VisibleNodes(TopNodes).ToList();
             int i = node == null ? -1 : list.IndexOf(node);
             switch (e.KeyCode)
             {

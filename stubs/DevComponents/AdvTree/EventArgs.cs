@@ -90,3 +90,12 @@ namespace DevComponents.AdvTree
         public DragDropEffects Effect { get; set; } = DragDropEffects.Move;
     }
 }
+
+namespace DevComponents.AdvTree
+{
+    /// <summary>Names of the element style classes of the tree.</summary>
+    public static class ElementStyleClassKeys
+    {
+        public const string TreeBackgroundKey = "TreeBackground";
+    }
+}

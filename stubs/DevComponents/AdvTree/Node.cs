@@ -38,9 +38,23 @@ namespace DevComponents.AdvTree
         public string Name { get; set; }
         public object Tag { get; set; }
         public object DataKey { get; set; }
+        public string TagString { get; set; }
+        public object ContextMenu { get; set; }
+
+        /// <summary>A control shown over the node's first cell.</summary>
+        public Control HostedControl { get => Cells[0].HostedControl; set => Cells[0].HostedControl = value; }
         public string TooltipText { get; set; }
 
-        public Node Parent { get; internal set; }
+        private Node _parent;
+
+        /// <summary>The parent node; a change calls OnParentChanged.</summary>
+        public Node Parent
+        {
+            get => _parent;
+            internal set { if (_parent == value) return; _parent = value; OnParentChanged(); }
+        }
+
+        protected virtual void OnParentChanged() { }
         internal AdvTree OwnerTree { get; set; }
 
         /// <summary>The tree the node is in.</summary>
@@ -172,7 +186,18 @@ namespace DevComponents.AdvTree
 
         public object GetValue(int cellIndex) => cellIndex < Cells.Count ? Cells[cellIndex].Text : null;
 
-        internal void Invalidate() => TreeControl?.Invalidate();
+        public void Invalidate() => TreeControl?.Invalidate();
+
+        /// <summary>The cell at a point of the tree control.</summary>
+        public Cell GetCellAt(int x, int y)
+        {
+            var tree = TreeControl;
+            var pt = tree == null ? new Point(x, y) : new Point(x - tree.AutoScrollPosition.X, y - tree.AutoScrollPosition.Y);
+            return Cells.FirstOrDefault(c => c.Bounds.Contains(pt));
+        }
+
+        /// <summary>Called before a cell of this node changes its check state; handlers may cancel.</summary>
+        protected internal virtual void OnBeforeCellCheck(Cell cell, AdvTreeCellBeforeCheckEventArgs e) { }
 
         public override string ToString() => Text;
     }
@@ -207,7 +232,30 @@ namespace DevComponents.AdvTree
         public Cell(string text, ElementStyle style) : this(text) { StyleNormal = style; }
 
         public Node Parent { get; internal set; }
-        public string Text { get => _text; set { _text = value ?? ""; Invalidate(); } }
+        public string Text
+        {
+            get => _text;
+            set
+            {
+                if (_text == (value ?? "")) return;
+                _text = value ?? "";
+                OnTextChanged();
+                Invalidate();
+            }
+        }
+
+        protected virtual void OnTextChanged() { }
+
+        /// <summary>The column of this cell.</summary>
+        public ColumnHeader ColumnHeader
+        {
+            get
+            {
+                var cols = Parent?.TreeControl?.Columns;
+                int i = Parent?.Cells.IndexOf(this) ?? -1;
+                return cols != null && i >= 0 && i < cols.Count ? cols[i] : null;
+            }
+        }
         public string Name { get; set; }
         public object Tag { get; set; }
         public CellImages Images { get; }
@@ -242,6 +290,12 @@ namespace DevComponents.AdvTree
         {
             if (_checkState == state) return;
             var tree = Parent?.TreeControl;
+            if (Parent != null)
+            {
+                var e = new AdvTreeCellBeforeCheckEventArgs(action, this, state);
+                Parent.OnBeforeCellCheck(this, e);
+                if (e.Cancel) return;
+            }
             if (tree != null && tree.DoBeforeCheck(this, state, action)) return;
             _checkState = state;
             // A radio button clears the other radio buttons among its siblings.
@@ -302,6 +356,28 @@ namespace DevComponents.AdvTree
         public Rectangle Bounds { get; internal set; }
         public Image Image { get; set; }
         internal AdvTree Tree { get; set; }
+
+        /// <summary>The tree of the column.</summary>
+        public AdvTree AdvTree => Tree;
+
+        /// <summary>Sizes the column to its widest cell and its header.</summary>
+        public void AutoSize()
+        {
+            var tree = Tree;
+            if (tree == null) return;
+            int index = tree.Columns.IndexOf(this);
+            int w = TextRenderer.MeasureText(Text ?? "", tree.Font).Width + 8;
+            foreach (var n in tree.AllNodes(tree.Nodes))
+                if (index < n.Cells.Count)
+                {
+                    var c = n.Cells[index];
+                    int cw = TextRenderer.MeasureText(c.Text, tree.Font).Width + 8 + (c.Images.Image?.Width ?? 0) + (c.CheckBoxVisible ? 16 : 0);
+                    if (index == 0) cw += n.Level * tree.Indent + tree.ExpandWidth;
+                    w = Math.Max(w, cw);
+                }
+            Width.Absolute = Math.Max(MinimumWidth, w);
+            tree.Invalidate();
+        }
     }
 
     /// <summary>The width of a column: absolute pixels, or a share of the tree's width.</summary>

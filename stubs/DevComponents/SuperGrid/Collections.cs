@@ -1,6 +1,7 @@
 // Stand-in for the DevComponents library, written from its callers: the SuperGrid collections. Adding an
 // element makes the owner its parent; a change lays the grid out again.
 using System.Collections.Generic;
+using System.Collections.Specialized;
 using System.Collections.ObjectModel;
 using System.Linq;
 
@@ -52,9 +53,17 @@ namespace DevComponents.DotNetBar.SuperGrid
     }
 
     /// <summary>The rows of a panel or of a row.</summary>
-    public class GridItemsCollection : GridElementCollection<GridElement>
+    public class GridItemsCollection : GridElementCollection<GridElement>, INotifyCollectionChanged
     {
         internal GridItemsCollection(GridElement owner) : base(owner) { }
+
+        public event NotifyCollectionChangedEventHandler CollectionChanged;
+
+        protected override void Changed()
+        {
+            base.Changed();
+            CollectionChanged?.Invoke(this, new NotifyCollectionChangedEventArgs(NotifyCollectionChangedAction.Reset));
+        }
     }
 
     public class GridCellCollection : GridElementCollection<GridCell>
@@ -90,10 +99,21 @@ namespace DevComponents.DotNetBar.SuperGrid
         {
             // Cells of bound rows follow the columns; they are made again for the new set.
             if (Owner is GridPanel p)
-                foreach (var r in p.RowList.OfType<GridRow>())
+                foreach (var r in p.AllRows())
                     if (r.DataItem != null) r.ClearCells();
             base.Changed();
         }
+    }
+
+    /// <summary>The group columns of a panel; a change groups its rows again.</summary>
+    public class GroupColumnCollection : Collection<GridColumn>
+    {
+        private readonly GridPanel _panel;
+        internal GroupColumnCollection(GridPanel panel) { _panel = panel; }
+        protected override void InsertItem(int index, GridColumn item) { base.InsertItem(index, item); _panel.ApplyGrouping(); }
+        protected override void SetItem(int index, GridColumn item) { base.SetItem(index, item); _panel.ApplyGrouping(); }
+        protected override void RemoveItem(int index) { base.RemoveItem(index); _panel.ApplyGrouping(); }
+        protected override void ClearItems() { base.ClearItems(); _panel.ApplyGrouping(); }
     }
 
     public class GroupHeaderCollection : Collection<ColumnGroupHeader> { }

@@ -1,5 +1,6 @@
 // Stand-in for the DevComponents library, written from its callers: the arguments of the SuperGrid events.
 using System;
+using System.Collections.Generic;
 using System.Windows.Forms;
 using DevComponents.DotNetBar.SuperGrid.Style;
 
@@ -159,6 +160,14 @@ namespace DevComponents.DotNetBar.SuperGrid
     public class GridGroupChangedEventArgs : GridEventArgs
     {
         public GridGroupChangedEventArgs(GridPanel gridPanel) : base(gridPanel) { }
+    }
+
+    public class GridGetGroupDetailRowsEventArgs : GridEventArgs
+    {
+        public GridGetGroupDetailRowsEventArgs(GridPanel gridPanel, GridGroup gridGroup) : base(gridPanel) { GridGroup = gridGroup; }
+        public GridGroup GridGroup { get; }
+        /// <summary>Rows a handler adds after the group's rows.</summary>
+        public List<GridRow> PostDetailRows { get; set; }
     }
 
     public class GridGetGroupIdEventArgs : GridEventArgs

@@ -70,6 +70,27 @@ namespace DevComponents.DotNetBar.SuperGrid
         public bool ShowCheckBox { get; set; } = true;
         public RowVisualStyles RowStyles { get; set; } = new RowVisualStyles();
 
+        /// <summary>The rows deleted and not yet purged.</summary>
+        public IEnumerable DeletedRows => AllRows().Where(r => r.IsDeleted).ToList();
+
+        /// <summary>Every row under this container, through its groups, in order.</summary>
+        internal IEnumerable<GridRow> AllRows()
+        {
+            foreach (var e in RowList)
+            {
+                if (e is GridRow r) yield return r;
+                if (e is GridContainer c && c.RowList.Count > 0)
+                    foreach (var sub in c.AllRows()) yield return sub;
+            }
+        }
+
+        /// <summary>Takes the deleted rows out.</summary>
+        public void PurgeDeletedRows()
+        {
+            foreach (GridRow r in DeletedRows) (r.Parent as GridContainer)?.RowList.Remove(r);
+            InvalidateLayout();
+        }
+
         public virtual bool IsSelected
         {
             get => GridPanel?.IsItemSelected(this) ?? false;
@@ -111,7 +132,6 @@ namespace DevComponents.DotNetBar.SuperGrid
         private GridRow _activeRow;
         private GridCell _activeCell;
         private readonly HashSet<GridElement> _selected = new HashSet<GridElement>();
-        private readonly List<GridRow> _deletedRows = new List<GridRow>();
         private bool _sortAscending;
 
         public GridPanel()
@@ -198,20 +218,6 @@ namespace DevComponents.DotNetBar.SuperGrid
         public GridTextRow Footer { get => _footer ?? (Footer = new GridFooter()); set { _footer = value; if (value != null) value.Parent = this; } }
         public GridTextRow Caption { get => Title; set => Title = value; }
 
-        /// <summary>The rows deleted and not yet purged.</summary>
-        public IEnumerable DeletedRows => _deletedRows;
-
-        public void PurgeDeletedRows()
-        {
-            foreach (var r in _deletedRows) RowList.Remove(r);
-            _deletedRows.Clear();
-            InvalidateLayout();
-        }
-
-        internal void MarkDeleted(GridRow row)
-        {
-            if (!_deletedRows.Contains(row)) _deletedRows.Add(row);
-        }
 
         // ---------------- data binding ----------------
 
@@ -259,7 +265,9 @@ namespace DevComponents.DotNetBar.SuperGrid
                 if (selectedItems.Contains(r.DataItem)) _selected.Add(r);
                 if (activeItem != null && Equals(r.DataItem, activeItem)) _activeRow = r;
             }
+            if (GroupColumns.Count > 0) ApplyGrouping();
             SuperGrid?.DoDataBindingComplete(this);
+            SuperGrid?.DoDataFilteringComplete(this);
         }
 
         private void Unhook()
@@ -283,6 +291,24 @@ namespace DevComponents.DotNetBar.SuperGrid
             _boundList.Remove(row.DataItem);
             RequestBinding();
             return true;
+        }
+
+        /// <summary>A new item added to the bound list (which must allow it); Nothing otherwise.</summary>
+        internal object AddNewBoundItem()
+        {
+            EnsureBound();
+            object item = null;
+            if (_boundList is IBindingList bl && bl.AllowNew) { item = bl.AddNew(); (bl as ICancelAddNew)?.EndNew(bl.IndexOf(item)); }
+            else if (_boundList != null && !_boundList.IsFixedSize && !_boundList.IsReadOnly)
+            {
+                var type = ListBindingHelper.GetListItemType(_boundList);
+                if (type == null || type.GetConstructor(Type.EmptyTypes) == null) return null;
+                item = Activator.CreateInstance(type);
+                _boundList.Add(item);
+            }
+            RequestBinding();
+            EnsureBound();
+            return item;
         }
 
         internal PropertyDescriptor FindProperty(object item, string name)
@@ -334,6 +360,12 @@ namespace DevComponents.DotNetBar.SuperGrid
         public void ClearSelectedCells() => ClearSelected(e => e is GridCell);
         public void ClearAll() => ClearSelected(e => true);
 
+        public void ClearDirtyRowMarkers()
+        {
+            foreach (var r in AllRows()) r.RowDirty = false;
+            InvalidateRender();
+        }
+
         private void ClearSelected(Func<GridElement, bool> which)
         {
             if (_selected.RemoveWhere(e => which(e)) > 0) { SuperGrid?.DoSelectionChanged(this); InvalidateRender(); }
@@ -341,7 +373,7 @@ namespace DevComponents.DotNetBar.SuperGrid
 
         public void SelectAll()
         {
-            foreach (var r in Rows.OfType<GridRow>()) _selected.Add(r);
+            foreach (var r in AllRows()) _selected.Add(r);
             SuperGrid?.DoSelectionChanged(this);
             InvalidateRender();
         }
@@ -350,7 +382,8 @@ namespace DevComponents.DotNetBar.SuperGrid
         public SelectedElementCollection GetSelectedRows()
         {
             var c = new SelectedElementCollection();
-            c.AddRange(Rows.Where(r => _selected.Contains(r)));
+            EnsureBound();
+            c.AddRange(AllRows().Where(r => _selected.Contains(r)));
             return c;
         }
 
@@ -364,7 +397,8 @@ namespace DevComponents.DotNetBar.SuperGrid
         public SelectedElementCollection GetSelectedCells()
         {
             var c = new SelectedElementCollection();
-            foreach (var r in Rows.OfType<GridRow>())
+            EnsureBound();
+            foreach (var r in AllRows())
                 c.AddRange(r.Cells.Where(cell => _selected.Contains(cell)));
             return c;
         }
@@ -420,12 +454,8 @@ namespace DevComponents.DotNetBar.SuperGrid
         {
             get
             {
-                foreach (var r in Rows)
-                {
-                    yield return r;
-                    if (r is GridRow gr && gr.RowList.Count > 0)
-                        foreach (var sub in gr.RowList) yield return sub;
-                }
+                EnsureBound();
+                foreach (var r in Flat(RowList)) yield return r;
             }
         }
 
@@ -435,11 +465,24 @@ namespace DevComponents.DotNetBar.SuperGrid
             var grid = SuperGrid;
             if (grid != null && y - grid.VScrollOffset < grid.RowsTop)
                 return Columns.FirstOrDefault(c => c.Visible && c.Bounds.Contains(x, c.Bounds.Y + 1));
-            return Rows.FirstOrDefault(r => r.Visible && r.Bounds.Contains(x, y));
+            EnsureBound();
+            return Flat(RowList).FirstOrDefault(r => r.Visible && r.Bounds.Contains(x, y));
+        }
+
+        private static IEnumerable<GridElement> Flat(GridItemsCollection rows)
+        {
+            foreach (var r in rows)
+            {
+                yield return r;
+                if (r is GridContainer c && c.RowList.Count > 0)
+                    foreach (var sub in Flat(c.RowList)) yield return sub;
+            }
         }
 
         public GridColumnCollection SortColumns { get; } = new GridColumnCollection(null);
-        public GridColumnCollection GroupColumns { get; } = new GridColumnCollection(null);
+        /// <summary>The columns the rows are grouped by; a change groups the rows again.</summary>
+        public GroupColumnCollection GroupColumns => _groupColumns ?? (_groupColumns = new GroupColumnCollection(this));
+        private GroupColumnCollection _groupColumns;
 
         public void SetSort(GridColumn column) => SetSort(column, column != null && column.SortDirection == SortDirection.Ascending ? SortDirection.Descending : SortDirection.Ascending);
 
@@ -460,7 +503,8 @@ namespace DevComponents.DotNetBar.SuperGrid
         /// <summary>Orders the rows by the sort columns (CompareElements handlers may give the order of two cells).</summary>
         internal void SortRows()
         {
-            var rows = Rows.ToList();
+            EnsureBound();
+            var rows = AllRows().Where(r => !r.IsDetailRow).Cast<GridElement>().ToList();
             if (SortColumns.Count == 0 || rows.Count < 2) return;
             var grid = SuperGrid;
             int Compare(GridElement x, GridElement y)
@@ -479,6 +523,7 @@ namespace DevComponents.DotNetBar.SuperGrid
             sorted.Sort((p, q) => { int c = Compare(p.r, q.r); return c != 0 ? c : p.i.CompareTo(q.i); });
             RowList.Clear();
             foreach (var p in sorted) RowList.Add(p.r);
+            if (GroupColumns.Count > 0) ApplyGrouping();
             InvalidateLayout();
         }
 
@@ -492,6 +537,41 @@ namespace DevComponents.DotNetBar.SuperGrid
 
         public void SetGroup(GridColumn column) { if (column != null && !GroupColumns.Contains(column)) GroupColumns.Add(column); }
         public void ClearGroup() => GroupColumns.Clear();
+
+        /// <summary>Puts the data rows into groups (one a distinct group id of each group column, nested),
+        /// with the detail rows GetGroupDetailRows handlers give; no group columns, the rows stand alone.</summary>
+        internal void ApplyGrouping()
+        {
+            var data = AllRows().Where(r => !r.IsDetailRow).ToList();
+            RowList.Clear();
+            if (GroupColumns.Count == 0) foreach (var r in data) RowList.Add(r);
+            else BuildGroups(RowList, data, 0);
+            InvalidateLayout();
+            SuperGrid?.DoGroupChanged(this);
+        }
+
+        private void BuildGroups(GridItemsCollection into, List<GridRow> rows, int level)
+        {
+            var column = GroupColumns[level];
+            var groups = new List<GridGroup>();
+            foreach (var row in rows)
+            {
+                var id = SuperGrid?.DoGetGroupId(this, row, column) ?? row.GetCell(column.ColumnIndex)?.Value;
+                var group = groups.FirstOrDefault(g => Equals(g.GroupValue, id));
+                if (group == null) groups.Add(group = new GridGroup(column, id));
+                group.Pending.Add(row);
+            }
+            foreach (var group in groups)
+            {
+                into.Add(group);
+                if (level + 1 < GroupColumns.Count) BuildGroups(group.RowList, group.Pending, level + 1);
+                else foreach (var r in group.Pending) group.RowList.Add(r);
+                group.Pending.Clear();
+                var detail = SuperGrid?.DoGetGroupDetailRows(this, group);
+                if (detail != null)
+                    foreach (var d in detail) { d.IsDetailRow = true; group.RowList.Add(d); }
+            }
+        }
 
         // ---------------- copying ----------------
 
@@ -535,10 +615,9 @@ namespace DevComponents.DotNetBar.SuperGrid
         private readonly GridCellCollection _cells;
         private int _height;
 
-        public GridRow() { _cells = new GridCellCollection(this); }
-
-        public GridRow(params object[] values) : this()
+        public GridRow(params object[] values)
         {
+            _cells = new GridCellCollection(this);
             if (values != null)
                 foreach (var v in values) _cells.Add(new GridCell(v));
         }
@@ -566,8 +645,10 @@ namespace DevComponents.DotNetBar.SuperGrid
         public GridCell this[string columnName] => Cells[columnName];
 
         public bool IsDeleted { get; internal set; }
+        public bool IsRowFilteredOut => false;
+        public void SetActive() => GridPanel?.SetActiveRow(this);
         public bool IsInsertRow => false;
-        public bool IsDetailRow => false;
+        public bool IsDetailRow { get; internal set; }
         public bool RowDirty { get; set; }
         public string InfoText { get; set; }
         public object EditState { get; set; }
@@ -617,7 +698,12 @@ namespace DevComponents.DotNetBar.SuperGrid
         public CellVisualStyles CellStyles { get; set; } = new CellVisualStyles();
         public bool ReadOnly { get => _readOnly; set => _readOnly = value; }
         public bool IsReadOnly => _readOnly || (GridColumn?.ReadOnly ?? false) || (GridRow?.ReadOnly ?? false) || (GridPanel?.ReadOnly ?? false);
-        public bool AllowEdit => !IsReadOnly && (GridColumn?.AllowEdit ?? true) && (GridPanel?.AllowEdit ?? true);
+        public bool AllowEdit
+        {
+            get => _allowEdit && !IsReadOnly && (GridColumn?.AllowEdit ?? true) && (GridPanel?.AllowEdit ?? true);
+            set => _allowEdit = value;
+        }
+        private bool _allowEdit = true;
         public bool IsSelected { get => GridPanel?.IsItemSelected(this) ?? false; set => GridPanel?.SetSelected(this, value); }
         public bool IsValueNull => Value == null || Value is DBNull;
         public Rectangle ContentBounds => Bounds;
@@ -682,13 +768,14 @@ namespace DevComponents.DotNetBar.SuperGrid
             get
             {
                 var v = Value;
-                string text = v == null || v is DBNull ? GridColumn?.NullString ?? GridPanel?.NullString ?? "" : Convert.ToString(v);
+                string text = v == null || v is DBNull ? NullString ?? GridColumn?.NullString ?? GridPanel?.NullString ?? "" : Convert.ToString(v);
                 var grid = SuperGrid;
                 return grid != null ? grid.DoGetCellFormattedValue(this, text) : text;
             }
         }
 
         public string Text => FormattedValue;
+        public string NullString { get; set; }
 
         /// <summary>Stores the edit control's value in the cell.</summary>
         public void UpdateCellValue(IGridCellEditControl editControl) => Value = editControl.EditorValue;
@@ -776,6 +863,30 @@ namespace DevComponents.DotNetBar.SuperGrid
         public string NullString { get; set; }
         public object DefaultNewRowCellValue { get; set; }
         public Type DataType { get; set; }
+        public bool EnableHeaderMarkup { get; set; }
+        public Tbool ShowPanelFilterExpr { get; set; }
+        public FilterMatchType FilterMatchType { get; set; }
+
+        /// <summary>The size the widest cell (and, asked, the header) of the column needs.</summary>
+        public Size GetMaximumCellSize(RowScope scope, bool includeHeader)
+        {
+            var grid = SuperGrid;
+            var font = grid?.Font ?? Control.DefaultFont;
+            int w = includeHeader ? TextRenderer.MeasureText(HeaderText ?? "", font).Width : 0;
+            int h = 0;
+            var panel = GridPanel;
+            panel?.EnsureBound();
+            var rows = panel?.AllRows() ?? Enumerable.Empty<GridRow>();
+            foreach (var row in rows.Where(r => scope == RowScope.All || r.Visible))
+            {
+                var cell = row.GetCell(ColumnIndex);
+                if (cell == null) continue;
+                var size = TextRenderer.MeasureText(cell.FormattedValue ?? "", font);
+                w = Math.Max(w, size.Width);
+                h = Math.Max(h, size.Height);
+            }
+            return new Size(w + 8, h);
+        }
         public int SelectedCellCount => GridPanel?.GetSelectedCells().OfType<GridCell>().Count(c => c.GridColumn == this) ?? 0;
         public int MinimumWidth { get; set; } = 5;
         public int FillWeight { get; set; } = 100;
@@ -820,6 +931,16 @@ namespace DevComponents.DotNetBar.SuperGrid
         public override string ToString() => HeaderText ?? Name ?? base.ToString();
     }
 
+    /// <summary>Rows that share a group id of a group column.</summary>
+    public class GridGroup : GridContainer
+    {
+        internal GridGroup(GridColumn column, object groupValue) { Column = column; GroupValue = groupValue; }
+        internal List<GridRow> Pending { get; } = new List<GridRow>();
+        public GridColumn Column { get; }
+        public object GroupValue { get; }
+        public string Text => (Column?.HeaderText ?? "") + ": " + Convert.ToString(GroupValue);
+    }
+
     /// <summary>A row of text over the grid (title, header, footer, caption).</summary>
     public class GridTextRow : GridElement
     {
@@ -853,6 +974,7 @@ namespace DevComponents.DotNetBar.SuperGrid
 
     public class ColumnGroupHeader : GridElement
     {
+        public int MinRowHeight { get; set; }
         public string Name { get; set; }
         public string HeaderText { get; set; }
         public int StartDisplayIndex { get; set; }
@@ -863,6 +985,7 @@ namespace DevComponents.DotNetBar.SuperGrid
 
     public class GridGroupByRow : GridTextRow
     {
+        public GridGroupByRow() { Visible = false; }
         public GroupBoxLayout GroupBoxLayout { get; set; }
         public string WatermarkText { get; set; }
     }
@@ -870,5 +993,6 @@ namespace DevComponents.DotNetBar.SuperGrid
     public class GridFilter : GridElement
     {
         public int RowHeight { get; set; }
+        public bool ShowPanelFilterExpr { get; set; }
     }
 }

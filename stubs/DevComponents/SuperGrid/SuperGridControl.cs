@@ -3,6 +3,7 @@
 // cells with the mouse and keys, edits a cell in place with the column's edit control, deletes rows, sorts
 // by a column header click, scrolls, and raises the grid's events where that work happens.
 using System;
+using System.Collections.Generic;
 using System.ComponentModel;
 using System.Drawing;
 using System.Linq;
@@ -19,7 +20,9 @@ namespace DevComponents.DotNetBar.SuperGrid
         private readonly HScrollBar _hScroll = new HScrollBar { Dock = DockStyle.Bottom, Visible = false };
         private IGridCellEditControl _editor;
         private GridCell _editCell;
-        private int _rowsTop, _contentHeight, _contentWidth;
+        private int _rowsTop, _contentHeight, _contentWidth, _insertRowTop = -1, _groupByTop = -1;
+        private GridColumn _pressedColumn;
+        private readonly List<Tuple<Rectangle, GridColumn>> _groupBoxes = new List<Tuple<Rectangle, GridColumn>>();
         private System.Collections.Generic.List<Tuple<Rectangle, string>> _titleLinks = new System.Collections.Generic.List<Tuple<Rectangle, string>>();
 
         public SuperGridControl()
@@ -36,6 +39,12 @@ namespace DevComponents.DotNetBar.SuperGrid
         public GridPanel PrimaryGrid { get; }
 
         public string LicenseKey { get; set; }
+        public TabSelection TabSelection { get; set; }
+        public bool TouchEnabled { get; set; }
+
+        /// <summary>Whether the scroll bars may show when the rows or columns need them.</summary>
+        public bool VScrollBarVisible { get; set; } = true;
+        public bool HScrollBarVisible { get; set; } = true;
 
         public int VScrollOffset
         {
@@ -100,6 +109,29 @@ namespace DevComponents.DotNetBar.SuperGrid
         public event EventHandler<GridTextRowMarkupLinkClickEventArgs> TextRowMarkupLinkClick;
         public event EventHandler<GridUpdateCellDisplayRangesEventArgs> UpdateCellDisplayRanges;
 
+        public event EventHandler<GridEventArgs> DataFilteringComplete;
+        public event EventHandler<GridGroupChangedEventArgs> GroupChanged;
+        public event EventHandler<GridGetGroupIdEventArgs> GetGroupId;
+        public event EventHandler<GridGetGroupDetailRowsEventArgs> GetGroupDetailRows;
+
+        internal void DoDataFilteringComplete(GridPanel panel) => DataFilteringComplete?.Invoke(this, new GridEventArgs(panel));
+        internal void DoGroupChanged(GridPanel panel) => GroupChanged?.Invoke(this, new GridGroupChangedEventArgs(panel));
+
+        internal object DoGetGroupId(GridPanel panel, GridRow row, GridColumn column)
+        {
+            var e = new GridGetGroupIdEventArgs(panel, row, column, row.GetCell(column.ColumnIndex)?.Value);
+            GetGroupId?.Invoke(this, e);
+            return e.GroupId;
+        }
+
+        internal List<GridRow> DoGetGroupDetailRows(GridPanel panel, GridGroup group)
+        {
+            if (GetGroupDetailRows == null) return null;
+            var e = new GridGetGroupDetailRowsEventArgs(panel, group);
+            GetGroupDetailRows(this, e);
+            return e.PostDetailRows;
+        }
+
         internal void DoSelectionChanged(GridPanel panel) => SelectionChanged?.Invoke(this, new GridEventArgs(panel));
         internal void DoActiveRowChanged(GridPanel panel) => ActiveRowChanged?.Invoke(this, new GridEventArgs(panel));
         internal void DoDataBindingComplete(GridPanel panel) => DataBindingComplete?.Invoke(this, new GridDataBindingCompleteEventArgs(panel));
@@ -155,6 +187,8 @@ namespace DevComponents.DotNetBar.SuperGrid
                 panel.Title.Bounds = new Rectangle(0, 0, ClientSize.Width, lines * TextRowHeight);
                 y += panel.Title.Bounds.Height;
             }
+            _groupByTop = panel.GroupByRow.Visible ? y : -1;
+            if (_groupByTop >= 0) y += TextRowHeight;
             int headerTop = y;
             if (panel.ShowColumnHeader) y += TextRowHeight;
             _rowsTop = y;
@@ -174,10 +208,10 @@ namespace DevComponents.DotNetBar.SuperGrid
             }
             _contentWidth = x;
 
-            foreach (var item in rows)
+            foreach (var item in panel.FlatRows) item.Bounds = Rectangle.Empty;
+            foreach (var item in DisplayItems(rows))
             {
                 int h = item is GridRow r ? r.Height : panel.DefaultRowHeight;
-                if (!item.Visible) h = 0;
                 item.Bounds = new Rectangle(0, y, x, h);
                 if (item is GridRow row)
                 {
@@ -190,12 +224,14 @@ namespace DevComponents.DotNetBar.SuperGrid
                 }
                 y += h;
             }
+            _insertRowTop = panel.AllowRowInsert && !panel.ReadOnly ? y : -1;
+            if (_insertRowTop >= 0) y += panel.DefaultRowHeight;
             _contentHeight = y;
             UpdateCellDisplayRanges?.Invoke(this, new GridUpdateCellDisplayRangesEventArgs(panel));
 
             int viewHeight = ClientSize.Height - (_hScroll.Visible ? _hScroll.Height : 0);
-            UpdateScrollBar(_vScroll, _contentHeight, viewHeight);
-            UpdateScrollBar(_hScroll, _contentWidth, ClientSize.Width - (_vScroll.Visible ? _vScroll.Width : 0));
+            UpdateScrollBar(_vScroll, VScrollBarVisible ? _contentHeight : 0, viewHeight);
+            UpdateScrollBar(_hScroll, HScrollBarVisible ? _contentWidth : 0, ClientSize.Width - (_vScroll.Visible ? _vScroll.Width : 0));
         }
 
         private static void UpdateScrollBar(ScrollBar bar, int content, int view)
@@ -245,9 +281,17 @@ namespace DevComponents.DotNetBar.SuperGrid
             g.SetClip(new Rectangle(0, _rowsTop, ClientSize.Width, ClientSize.Height - _rowsTop));
             g.TranslateTransform(-hOff, -vOff);
             bool alternate = false;
-            foreach (var item in panel.Rows)
+            foreach (var item in DisplayItems(panel.Rows))
             {
-                if (!item.Visible || item.Bounds.Bottom < vOff + _rowsTop || item.Bounds.Top > vOff + ClientSize.Height) { alternate = !alternate; continue; }
+                if (item.Bounds.Bottom < vOff + _rowsTop || item.Bounds.Top > vOff + ClientSize.Height) { alternate = !alternate; continue; }
+                if (item is GridGroup group)
+                {
+                    var gb = new Rectangle(hOff, group.Bounds.Y, Math.Max(_contentWidth, ClientSize.Width), group.Bounds.Height);
+                    g.FillRectangle(SystemBrushes.ControlLight, gb);
+                    TextRenderer.DrawText(g, (group.Expanded ? "\u25BC " : "\u25B6 ") + group.Text + " (" + group.AllRows().Count(r => !r.IsDetailRow) + ")",
+                        Font, gb, ForeColor, TextFormatFlags.VerticalCenter);
+                    continue;
+                }
                 if (!(item is GridRow row)) continue;
                 if (panel.ShowRowHeaders)
                 {
@@ -268,6 +312,8 @@ namespace DevComponents.DotNetBar.SuperGrid
             g.ResetTransform();
             g.ResetClip();
 
+            if (_insertRowTop >= 0 && panel.ShowRowHeaders)
+                TextRenderer.DrawText(g, "*", Font, new Rectangle(0, _insertRowTop - vOff, panel.RowHeaderWidth, panel.DefaultRowHeight), ForeColor);
             if (panel.Rows.Count == 0 && !string.IsNullOrEmpty(panel.NoRowsText))
                 TextRenderer.DrawText(g, panel.NoRowsText, Font, new Rectangle(0, _rowsTop, ClientSize.Width, TextRowHeight), SystemColors.GrayText);
 
@@ -277,6 +323,7 @@ namespace DevComponents.DotNetBar.SuperGrid
                 PaintBox(g, panel.Title.Bounds, style.Background, SystemColors.Control);
                 _titleLinks = Markup.Draw(g, panel.Title.Text, style.Font ?? Font, panel.Title.Bounds, style.TextColor.IsEmpty ? ForeColor : style.TextColor, TextRowHeight);
             }
+            if (_groupByTop >= 0) PaintGroupByRow(g, panel);
             if (panel.ShowColumnHeader)
             {
                 var headerStyle = panel.DefaultVisualStyles.ColumnHeaderStyles.Default;
@@ -290,6 +337,42 @@ namespace DevComponents.DotNetBar.SuperGrid
                     TextRenderer.DrawText(g, text, headerStyle.Font ?? Font, b, headerStyle.TextColor.IsEmpty ? ForeColor : headerStyle.TextColor, TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis);
                 }
                 g.ResetTransform();
+            }
+        }
+
+        /// <summary>The strip that holds a box a group column, or its watermark while there is none.</summary>
+        private void PaintGroupByRow(Graphics g, GridPanel panel)
+        {
+            var strip = new Rectangle(0, _groupByTop, ClientSize.Width, TextRowHeight);
+            g.FillRectangle(SystemBrushes.ControlLight, strip);
+            _groupBoxes.Clear();
+            if (panel.GroupColumns.Count == 0)
+            {
+                TextRenderer.DrawText(g, panel.GroupByRow.WatermarkText ?? panel.GroupByRow.Text ?? "", Font, strip, SystemColors.GrayText, TextFormatFlags.VerticalCenter);
+                return;
+            }
+            int x = 4;
+            foreach (var col in panel.GroupColumns)
+            {
+                int w = TextRenderer.MeasureText(g, col.HeaderText ?? "", Font).Width + 10;
+                var box = new Rectangle(x, _groupByTop + 2, w, TextRowHeight - 4);
+                g.FillRectangle(SystemBrushes.Control, box);
+                g.DrawRectangle(SystemPens.ControlDark, box);
+                TextRenderer.DrawText(g, col.HeaderText, Font, box, ForeColor, TextFormatFlags.VerticalCenter | TextFormatFlags.HorizontalCenter);
+                _groupBoxes.Add(Tuple.Create(box, col));
+                x += w + 4;
+            }
+        }
+
+        /// <summary>The rows and groups that show, in display order (rows of collapsed groups left out).</summary>
+        private static IEnumerable<GridElement> DisplayItems(GridItemsCollection rows)
+        {
+            foreach (var e in rows)
+            {
+                if (!e.Visible) continue;
+                yield return e;
+                if (e is GridGroup g && g.Expanded)
+                    foreach (var sub in DisplayItems(g.RowList)) yield return sub;
             }
         }
 
@@ -380,20 +463,53 @@ namespace DevComponents.DotNetBar.SuperGrid
                 TextRowMarkupLinkClick?.Invoke(this, new GridTextRowMarkupLinkClickEventArgs(panel, panel.Title, link.Item2, link.Item2));
                 return;
             }
+            _pressedColumn = null;
+            if (_groupByTop >= 0 && e.Y >= _groupByTop && e.Y < _groupByTop + TextRowHeight)
+            {
+                // A click on a group box takes that column out of the grouping.
+                var box = _groupBoxes.FirstOrDefault(b => b.Item1.Contains(e.Location));
+                if (box != null) panel.GroupColumns.Remove(box.Item2);
+                return;
+            }
             var hit = GetElementAt(e.X, e.Y);
             if (hit is GridColumn col)
             {
-                if (e.Button != MouseButtons.Left) return;
-                if (panel.ColumnHeaderClickBehavior == ColumnHeaderClickBehavior.SortAndReorder && col.AllowSort && col.ColumnSortMode != ColumnSortMode.None)
-                    panel.SetSort(col);
-                else if (panel.ColumnHeaderClickBehavior == ColumnHeaderClickBehavior.Select || panel.ColumnHeaderClickBehavior == ColumnHeaderClickBehavior.SelectColumn)
-                {
-                    if ((ModifierKeys & Keys.Control) == 0 || !panel.MultiSelect) panel.ClearAll();
-                    panel.SetSelected(col, true);
-                }
+                if (e.Button == MouseButtons.Left) _pressedColumn = col;
                 return;
             }
+            OnMouseDownRows(e, hit);
+        }
+
+        /// <summary>A column header released over the group-by strip groups by it; released on itself, it sorts or selects.</summary>
+        protected override void OnMouseUp(MouseEventArgs e)
+        {
+            base.OnMouseUp(e);
+            var col = _pressedColumn;
+            _pressedColumn = null;
+            if (col == null) return;
+            var panel = PrimaryGrid;
+            if (_groupByTop >= 0 && e.Y >= _groupByTop && e.Y < _groupByTop + TextRowHeight) { panel.SetGroup(col); return; }
+            if (GetElementAt(e.X, e.Y) != col) return;
+            if (panel.ColumnHeaderClickBehavior == ColumnHeaderClickBehavior.SortAndReorder && col.AllowSort && col.ColumnSortMode != ColumnSortMode.None)
+                panel.SetSort(col);
+            else if (panel.ColumnHeaderClickBehavior == ColumnHeaderClickBehavior.Select || panel.ColumnHeaderClickBehavior == ColumnHeaderClickBehavior.SelectColumn)
+            {
+                if ((ModifierKeys & Keys.Control) == 0 || !panel.MultiSelect) panel.ClearAll();
+                panel.SetSelected(col, true);
+            }
+        }
+
+        private void OnMouseDownRows(MouseEventArgs e, GridElement hit)
+        {
+            var panel = PrimaryGrid;
+            if (hit is GridGroup hitGroup) { hitGroup.Expanded = !hitGroup.Expanded; Invalidate(); return; }
             var row = hit as GridRow ?? (hit as GridCell)?.GridRow;
+            int gy = e.Y + VScrollOffset;
+            if (row == null && _insertRowTop >= 0 && gy >= _insertRowTop && gy < _insertRowTop + panel.DefaultRowHeight && e.Y >= _rowsTop)
+            {
+                InsertRow(e.X + HScrollOffset);
+                return;
+            }
             if (row == null) return;
             bool keep = panel.MultiSelect && (ModifierKeys & (Keys.Control | Keys.Shift)) != 0;
             if (hit is GridRow && panel.ShowRowHeaders && e.X + HScrollOffset < panel.RowHeaderWidth)
@@ -472,7 +588,7 @@ namespace DevComponents.DotNetBar.SuperGrid
             base.OnKeyDown(e);
             if (e.Handled || _editor != null) return;
             var panel = PrimaryGrid;
-            var rows = panel.Rows.OfType<GridRow>().Where(r => r.Visible).ToList();
+            var rows = DisplayItems(panel.Rows).OfType<GridRow>().ToList();
             int i = panel.ActiveRow == null ? -1 : rows.IndexOf(panel.ActiveRow);
             switch (e.KeyCode)
             {
@@ -503,6 +619,33 @@ namespace DevComponents.DotNetBar.SuperGrid
             }
         }
 
+        public event EventHandler<GridRowSetDefaultValuesEventArgs> RowSetDefaultValues;
+
+        /// <summary>Adds a row for the user (to the bound list, or as an own row), lets RowSetDefaultValues
+        /// handlers fill it, selects it and edits the cell of the clicked column.</summary>
+        private void InsertRow(int x)
+        {
+            var panel = PrimaryGrid;
+            GridRow row;
+            if (panel.DataSource != null)
+            {
+                var item = panel.AddNewBoundItem();
+                if (item == null) return;
+                row = panel.AllRows().FirstOrDefault(r => ReferenceEquals(r.DataItem, item));
+                if (row == null) return;
+            }
+            else
+            {
+                row = new GridRow();
+                panel.Rows.Add(row);
+            }
+            RowSetDefaultValues?.Invoke(this, new GridRowSetDefaultValuesEventArgs(panel, row, NewRowContext.RowInit));
+            DoLayout();
+            SelectRow(row, false);
+            var cell = row.Cells.FirstOrDefault(c => c.Bounds.Left <= x && x < c.Bounds.Right);
+            if (cell != null) { panel.SetActiveCell(cell); StartEdit(cell, true); }
+        }
+
         /// <summary>Deletes the selected rows: bound items leave their list, own rows are marked deleted.</summary>
         private void DeleteSelectedRows()
         {
@@ -515,7 +658,6 @@ namespace DevComponents.DotNetBar.SuperGrid
                 {
                     row.IsDeleted = true;
                     row.Visible = false;
-                    panel.MarkDeleted(row);
                 }
                 panel.SetSelected(row, false);
             }
