@@ -1,12 +1,13 @@
 namespace calmeZo.Licensing.Common.Extensions
 {
   /// <summary>
-  /// Value 2 is skipped, so Enum is 3 and Primitive is 4.
+  /// Sensitive marks entries that carry secrets, such as a whole certificate.
   /// </summary>
   public enum LogType
   {
     Entity = 0,
     Model = 1,
+    Sensitive = 2,
     Enum = 3,
     Primitive = 4,
   }

@@ -131,6 +131,15 @@ namespace calmeZo.Licensing.Common.Resources {
         }
         
         /// <summary>
+        ///   Looks up a localized string similar to Initialising the certificate.
+        /// </summary>
+        public static string InitialisingCertificate {
+            get {
+                return ResourceManager.GetString("InitialisingCertificate", resourceCulture);
+            }
+        }
+        
+        /// <summary>
         ///   Looks up a localized string similar to An unexpected error occurred while trying to archive log files..
         /// </summary>
         public static string ErrorArchivingLogFiles {
