@@ -1,6 +1,7 @@
 // Stand-in for the DevComponents library, written from its callers: bars, ribbon, context menus and the ribbon
 // form. They show their items through Windows Forms tool strips and menus.
 using System;
+using System.Collections.Generic;
 using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
@@ -72,6 +73,7 @@ namespace DevComponents.DotNetBar
     {
         private DockContainerItem selectedDock;
         private eLayoutType layoutType;
+        private readonly Dictionary<DockContainerItem, TabItem> dockTabs = new Dictionary<DockContainerItem, TabItem>();
 
         public Bar() { }
         public Bar(string text) { Text = text; }
@@ -82,7 +84,20 @@ namespace DevComponents.DotNetBar
         public eLayoutType LayoutType
         {
             get => layoutType;
-            set { layoutType = value; Strip.Dock = value == eLayoutType.DockContainer ? DockStyle.Bottom : DockStyle.Fill; }
+            set
+            {
+                layoutType = value;
+                bool dock = value == eLayoutType.DockContainer;
+                Strip.Visible = !dock;
+                if (dock && DockTabControl.Parent != this)
+                {
+                    Controls.Add(DockTabControl);
+                    DockTabControl.SelectedTabChanged += (s, e) =>
+                    {
+                        foreach (var kv in dockTabs) if (kv.Value == e.NewValue) { SelectedDockContainerItem = kv.Key; break; }
+                    };
+                }
+            }
         }
         public eDockSide DockSide { get; set; }
         public DockSite DockedSite { get; internal set; }
@@ -119,7 +134,8 @@ namespace DevComponents.DotNetBar
         public eDoubleClickBarBehavior DoubleClickBehavior { get; set; }
         public Color SingleLineColor { get; set; }
         public ColorScheme ColorScheme { get; } = new ColorScheme();
-        public DockTabStripSettings DockTabControl { get; } = new DockTabStripSettings();
+        public TabStrip DockTabControl { get; } = new TabStrip { Dock = DockStyle.Fill, TabAlignment = eTabStripAlignment.Bottom };
+        public eTabStripAlignment DockTabAlignment { get => DockTabControl.TabAlignment; set => DockTabControl.TabAlignment = value; }
 
         public event DockTabClosingEventHandler DockTabClosing;
         public event DockTabChangeEventHandler DockTabChange;
@@ -135,10 +151,9 @@ namespace DevComponents.DotNetBar
                 if (selectedDock == value) return;
                 var e = new DockTabChangeEventArgs(selectedDock, value);
                 DockTabChange?.Invoke(this, e);
-                if (e.Cancel) return;
-                selectedDock = value;
+                if (!e.Cancel) selectedDock = value;
                 ShowSelectedDockItem();
-                Manager?.RaiseDockTabChange(this, e);
+                if (!e.Cancel) Manager?.RaiseDockTabChange(this, e);
             }
         }
 
@@ -154,30 +169,32 @@ namespace DevComponents.DotNetBar
 
         internal override void OnItemsShown() { ShowSelectedDockItem(); }
 
-        /// <summary>Shows the selected dock container item's control and hides the others.</summary>
+        /// <summary>Shows the dock container items as the tabs of the dock tab strip, the selected one's control
+        /// over them.</summary>
         internal void ShowSelectedDockItem()
         {
-            if (selectedDock == null || !Items.Contains(selectedDock))
-            {
-                selectedDock = null;
-                foreach (BaseItem i in Items) if (i is DockContainerItem d) { selectedDock = d; break; }
-            }
+            if (layoutType != eLayoutType.DockContainer) return;
+            var tabs = new List<BaseItem>();
             foreach (BaseItem i in Items)
             {
-                if (!(i is DockContainerItem d) || d.Control == null) continue;
-                if (d.View != null) d.UpdateView(d.View);
-                if (d.Control.Parent != this) { Controls.Add(d.Control); d.Control.Dock = DockStyle.Fill; }
-                d.Control.Visible = d == selectedDock;
-                if (d.Control.Visible) d.Control.BringToFront();
+                if (!(i is DockContainerItem d)) continue;
+                if (!dockTabs.TryGetValue(d, out var t)) dockTabs[d] = t = new TabItem();
+                t.Text = d.Text; t.Image = d.Image; t.Visible = d.Visible;
+                if (d.Control != null) t.AttachedControl = d.Control;
+                tabs.Add(t);
             }
+            if (selectedDock == null || !Items.Contains(selectedDock))
+                selectedDock = tabs.Count > 0 ? FindDock((TabItem)tabs[0]) : null;
+            DockTabControl.Tabs.Clear();
+            DockTabControl.Tabs.AddRange(tabs.ToArray());
+            DockTabControl.SelectedTab = selectedDock == null ? null : dockTabs[selectedDock];
         }
-    }
 
-    /// <summary>Settings of the tab strip of a docked bar.</summary>
-    public class DockTabStripSettings
-    {
-        public eTabCloseButtonPosition CloseButtonPosition { get; set; }
-        public bool CloseButtonVisible { get; set; }
+        private DockContainerItem FindDock(TabItem t)
+        {
+            foreach (var kv in dockTabs) if (kv.Value == t) return kv.Key;
+            return null;
+        }
     }
 
     /// <summary>A group of items on a ribbon panel, with its caption below them.</summary>
@@ -294,6 +311,8 @@ namespace DevComponents.DotNetBar
     /// <summary>A panel that shows the items it holds.</summary>
     public class ItemPanel : ItemHostControl
     {
+        public bool AutoScroll { get; set; }
+        public bool ReserveLeftSpace { get; set; }
         public eOrientation LayoutOrientation { get; set; }
         public bool MultiLine { get; set; }
     }

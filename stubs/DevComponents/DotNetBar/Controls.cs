@@ -52,6 +52,7 @@ namespace DevComponents.DotNetBar
         public bool Checked { get; set; }
         public ElementStyle BackgroundStyle { get; } = new ElementStyle();
         public virtual string Tooltip { get; set; }
+        public ColorScheme ColorScheme { get; } = new ColorScheme();
         public ShapeDescriptor Shape { get; set; }
         public bool FocusCuesEnabled { get; set; } = true;
         public Size ImageFixedSize { get; set; }
@@ -333,6 +334,47 @@ namespace DevComponents.DotNetBar.Controls
         public bool RenderBorder { get; set; }
         public bool FocusCuesEnabled { get; set; } = true;
         public bool PopupCloseButtonVisible { get; set; }
+
+        /// <summary>Comma separated property names of the data items shown as the columns of the drop-down.</summary>
+        public string DropDownColumns { get; set; } = "";
+        /// <summary>Comma separated headers of those columns.</summary>
+        public string DropDownColumnsHeaders { get; set; } = "";
+        /// <summary>The tree that shows the data items in columns, once the data source is set with columns.</summary>
+        public AdvTree.AdvTree MultiColumnDisplayControl { get; private set; }
+
+        public event DataColumnEventHandler DataColumnCreated;
+
+        /// <summary>With columns named, builds the column tree over the data source, raising DataColumnCreated
+        /// for each column.</summary>
+        protected override void OnDataSourceChanged(EventArgs e)
+        {
+            if (DataSource != null && !string.IsNullOrWhiteSpace(DropDownColumns))
+            {
+                var tree = new AdvTree.AdvTree();
+                var names = DropDownColumns.Split(',');
+                var headers = (DropDownColumnsHeaders ?? "").Split(',');
+                for (int i = 0; i < names.Length; i++)
+                {
+                    var c = new AdvTree.ColumnHeader(i < headers.Length && headers[i].Trim() != "" ? headers[i].Trim() : names[i].Trim())
+                    { DataFieldName = names[i].Trim() };
+                    tree.Columns.Add(c);
+                    DataColumnCreated?.Invoke(this, new DataColumnEventArgs(c));
+                }
+                var props = ListBindingHelper.GetListItemProperties(DataSource);
+                foreach (var item in (System.Collections.IEnumerable)ListBindingHelper.GetList(DataSource))
+                {
+                    var node = new AdvTree.Node { DataKey = item, Tag = item };
+                    for (int i = 0; i < names.Length; i++)
+                    {
+                        var text = Convert.ToString(props.Find(names[i].Trim(), true)?.GetValue(item));
+                        if (i == 0) node.Text = text; else node.Cells.Add(new AdvTree.Cell(text));
+                    }
+                    tree.Nodes.Add(node);
+                }
+                MultiColumnDisplayControl = tree;
+            }
+            base.OnDataSourceChanged(e);
+        }
     }
 
     public delegate void CheckBoxXChangeEventHandler(object sender, CheckBoxXChangeEventArgs e);

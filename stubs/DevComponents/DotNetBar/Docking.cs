@@ -30,18 +30,11 @@ namespace DevComponents.DotNetBar
             set { if (value && RootOwner() is Bar b) b.SelectedDockContainerItem = this; }
         }
 
-        internal override IEnumerable<ToolStripItem> CreateViews(bool inMenu)
+        /// <summary>Selects the item in its bar and focuses its control.</summary>
+        public void Focus()
         {
-            View = new ToolStripButton();
-            View.Click += (s, e) => { Selected = true; OnClick(EventArgs.Empty); };
-            UpdateView(View);
-            yield return View;
-        }
-
-        internal override void UpdateView(ToolStripItem v)
-        {
-            base.UpdateView(v);
-            ((ToolStripButton)v).Checked = Selected;
+            Selected = true;
+            control?.Focus();
         }
     }
 
@@ -211,6 +204,10 @@ namespace DevComponents.DotNetBar
         }
 
         internal void RaiseDockTabClosing(Bar bar, DockTabClosingEventArgs e) { DockTabClosing?.Invoke(bar, e); }
+
+        private readonly List<BaseItem> popups = new List<BaseItem>();
+        /// <summary>Keeps a popup item so that the manager's shortcuts reach it.</summary>
+        public void RegisterPopup(BaseItem item) { if (!popups.Contains(item)) popups.Add(item); }
     }
 
     /// <summary>Colours of bars and menus.</summary>
@@ -224,6 +221,6 @@ namespace DevComponents.DotNetBar
         public Color TabBackground { get; set; } = SystemColors.Control;
         public int ItemExpandedBackgroundGradientAngle { get; set; } = 90;
         public ePredefinedColorScheme PredefinedColorScheme { get; set; }
-        public bool CustomizeBackground { get; set; }
+        public Color CustomizeBackground { get; set; }
     }
 }

@@ -33,6 +33,7 @@ namespace DevComponents.DotNetBar
         public int BorderRightWidth { get; set; }
         public Color BorderColor { get; set; } = Color.Empty;
         public Color BorderBottomColor { get; set; } = Color.Empty;
+        public Color BorderTopColor { get; set; } = Color.Empty;
         public eColorSchemePart BorderColorSchemePart { get; set; }
         public eCornerType CornerType { get; set; }
         public int CornerDiameter { get; set; }
@@ -51,6 +52,16 @@ namespace DevComponents.DotNetBar
         public int MarginBottom { get; set; }
         public int MarginLeft { get; set; }
         public int MarginRight { get; set; }
+        public int MaximumHeight { get; set; }
+
+        /// <summary>A new style holding the same values.</summary>
+        public ElementStyle Copy()
+        {
+            var c = new ElementStyle();
+            foreach (var p in typeof(ElementStyle).GetProperties())
+                if (p.CanWrite && p.DeclaringType == typeof(ElementStyle)) p.SetValue(c, p.GetValue(this));
+            return c;
+        }
     }
 
     /// <summary>A colour that may come from a colour scheme part.</summary>

@@ -9,7 +9,7 @@ namespace DevComponents.DotNetBar
         ItemBackground, ItemCheckedBackground, ItemPanel, ItemPressedBackground, ItemPressedBackground2, ItemText,
         MenuBackground, PanelBackground, PanelBackground2, PanelBorder, PanelText, Window
     }
-    public enum eStyleBorderType { None, Solid, Dash, Dot, DashDot, DashDotDot, Double, Etched, Raised, Lowered }
+    public enum eStyleBorderType { None, Solid, Dash, Dot, DashDot, DashDotDot, Double, Etched, Raised, Lowered, Single = Solid }
     public enum eCornerType { Inherit, Square, Rounded, Diagonal, Rectangle = Square, Rectangular = Square }
     public enum eStyleTextAlignment { Near, Center, Far }
     public enum eStyleTextTrimming { None, Character, EllipsisCharacter, EllipsisPath, EllipsisWord, Word }

@@ -36,7 +36,12 @@ namespace DevComponents.DotNetBar
     /// <summary>A combo box among the items.</summary>
     public class ComboBoxItem : HostItem<ComboBoxEx>
     {
-        public ComboBoxItem() { Host.SelectedIndexChanged += (s, e) => SelectedIndexChanged?.Invoke(this, e); }
+        public ComboBoxItem()
+        {
+            Host.SelectedIndexChanged += (s, e) => SelectedIndexChanged?.Invoke(this, e);
+            Host.TextChanged += (s, e) => ComboBoxTextChanged?.Invoke(this, e);
+            Host.LostFocus += (s, e) => LostFocus?.Invoke(this, e);
+        }
         public ComboBoxItem(string name) : this() { Name = name; }
         public ComboBoxItem(string name, string text) : this(name) { Text = text; }
 
@@ -53,6 +58,8 @@ namespace DevComponents.DotNetBar
         public override string Text { get => Host.Text; set => Host.Text = value ?? ""; }
 
         public event EventHandler SelectedIndexChanged;
+        public event EventHandler ComboBoxTextChanged;
+        public event EventHandler LostFocus;
     }
 
     /// <summary>A text box among the items.</summary>

@@ -208,6 +208,7 @@ namespace DevComponents.DotNetBar
         public Color HotForeColor { get; set; }
         public Icon Icon { get; set; }
         public Size ImageFixedSize { get; set; }
+        public Size FixedSize { get; set; }
         public int ImagePaddingHorizontal { get; set; }
         public string Symbol { get; set; }
         public Font PopupFont => Font ?? SystemFonts.MenuFont;

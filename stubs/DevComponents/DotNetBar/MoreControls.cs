@@ -148,11 +148,11 @@ namespace DevComponents.DotNetBar
 
         public Wizard()
         {
-            back.Text = LocalizationKeys.Localize("WizardBackButton", back.Text);
-            next.Text = LocalizationKeys.Localize("WizardNextButton", next.Text);
-            finish.Text = LocalizationKeys.Localize("WizardFinishButton", finish.Text);
-            cancel.Text = LocalizationKeys.Localize("WizardCancelButton", cancel.Text);
-            help.Text = LocalizationKeys.Localize("WizardHelpButton", help.Text);
+            back.Text = LocalizationKeys.Localize(LocalizationKeys.WizardBackButton, back.Text);
+            next.Text = LocalizationKeys.Localize(LocalizationKeys.WizardNextButton, next.Text);
+            finish.Text = LocalizationKeys.Localize(LocalizationKeys.WizardFinishButton, finish.Text);
+            cancel.Text = LocalizationKeys.Localize(LocalizationKeys.WizardCancelButton, cancel.Text);
+            help.Text = LocalizationKeys.Localize(LocalizationKeys.WizardHelpButton, help.Text);
             footer.Controls.AddRange(new Control[] { cancel, finish, next, back, help });
             Controls.Add(pageArea);
             Controls.Add(footer);
@@ -171,6 +171,20 @@ namespace DevComponents.DotNetBar
         public Font HeaderCaptionFont { get; set; }
         public Font HeaderDescriptionFont { get; set; }
         public int HeaderDescriptionIndent { get; set; }
+        public int HeaderTitleIndent { get; set; }
+        public int HeaderHeight { get; set; }
+        public int FooterHeight { get => footer.Height; set => footer.Height = value; }
+        public Image HeaderImage { get; set; }
+        public Size HeaderImageSize { get; set; }
+        public bool HeaderImageVisible { get; set; } = true;
+        public int BackButtonWidth { get => back.Width; set => back.Width = value; }
+        public int NextButtonWidth { get => next.Width; set => next.Width = value; }
+        public int FinishButtonWidth { get => finish.Width; set => finish.Width = value; }
+        public int CancelButtonWidth { get => cancel.Width; set => cancel.Width = value; }
+        public int HelpButtonWidth { get => help.Width; set => help.Width = value; }
+        public int FinishButtonTabIndex { get => finish.TabIndex; set => finish.TabIndex = value; }
+        public string FinishButtonText { get => finish.Text; set => finish.Text = value; }
+        public bool HelpButtonVisible { get => help.Visible; set => help.Visible = value; }
         public Button NextButtonControl => next;
         public Button BackButtonControl => back;
         public Button FinishButtonControl => finish;
@@ -343,6 +357,7 @@ namespace DevComponents.DotNetBar
     /// <summary>An item of a list box.</summary>
     public class ListBoxItem : BaseItem
     {
+        public bool HotTracking { get; set; }
         public CheckState CheckState { get; set; }
         public bool IsSelected { get; private set; }
         public void SetIsSelected(bool value, eEventSource source) { IsSelected = value; }
@@ -396,14 +411,58 @@ namespace DevComponents.DotNetBar
     /// <summary>A property grid showing the properties of the selected object.</summary>
     public class AdvPropertyGrid : PropertyGrid
     {
+        private object selected;
         public Color GridLinesColor { get; set; }
         public AdvPropertyGridLocalization SystemText { get; } = new AdvPropertyGridLocalization();
         public List<PropertySettings> PropertySettings { get; } = new List<PropertySettings>();
+
+        /// <summary>The object shown; its properties show as the property settings say.</summary>
+        public new object SelectedObject
+        {
+            get => selected;
+            set { selected = value; base.SelectedObject = value == null ? null : new SettingsDescriptor(value, PropertySettings); }
+        }
+
+        public void RefreshPropertyValues() { Refresh(); }
+
+        /// <summary>Describes an object with its properties renamed, hidden or made read-only by the settings.</summary>
+        private sealed class SettingsDescriptor : CustomTypeDescriptor
+        {
+            private readonly object target;
+            private readonly List<PropertySettings> settings;
+            public SettingsDescriptor(object target, List<PropertySettings> settings) : base(TypeDescriptor.GetProvider(target).GetTypeDescriptor(target))
+            { this.target = target; this.settings = settings; }
+
+            public override object GetPropertyOwner(PropertyDescriptor pd) => target;
+
+            public override PropertyDescriptorCollection GetProperties(Attribute[] attributes)
+            {
+                var list = new List<PropertyDescriptor>();
+                foreach (PropertyDescriptor p in TypeDescriptor.GetProperties(target, attributes))
+                {
+                    var s = settings.Find(x => x.PropertyName == p.Name);
+                    if (s == null) { list.Add(p); continue; }
+                    if (!s.Visible) continue;
+                    var attrs = new List<Attribute>();
+                    if (s.DisplayName != null) attrs.Add(new DisplayNameAttribute(s.DisplayName));
+                    if (s.Category != null) attrs.Add(new CategoryAttribute(s.Category));
+                    if (s.Description != null) attrs.Add(new DescriptionAttribute(s.Description));
+                    if (s.ReadOnly) attrs.Add(ReadOnlyAttribute.Yes);
+                    list.Add(TypeDescriptor.CreateProperty(target.GetType(), p, attrs.ToArray()));
+                }
+                return new PropertyDescriptorCollection(list.ToArray());
+            }
+
+            public override PropertyDescriptorCollection GetProperties() => GetProperties(null);
+        }
     }
 
     public class AdvPropertyGridLocalization
     {
         public string ErrorSettingPropertyValueTooltip { get; set; }
+        public string AlphabeticalToolbarTooltip { get; set; }
+        public string CategorizeToolbarTooltip { get; set; }
+        public string SearchBoxWatermarkText { get; set; }
     }
 
     /// <summary>How a property grid shows one property.</summary>
@@ -423,9 +482,10 @@ namespace DevComponents.DotNetBar
     {
         public PropertyValueListEventArgs(string propertyName) { PropertyName = propertyName; }
         public string PropertyName { get; }
+        public PropertyDescriptor PropertyDescriptor { get; set; }
+        public object TargetComponent { get; set; }
         public List<string> ValueList { get; set; }
-        public bool IsListValue { get; set; }
-        public bool Handled { get; set; }
+        public bool IsListValid { get; set; }
     }
 
     public class ConvertValueEventArgs : EventArgs
@@ -433,30 +493,47 @@ namespace DevComponents.DotNetBar
         public ConvertValueEventArgs(string propertyName, object typedValue, string stringValue)
         { PropertyName = propertyName; TypedValue = typedValue; StringValue = stringValue; }
         public string PropertyName { get; }
+        public PropertyDescriptor PropertyDescriptor { get; set; }
         public object TypedValue { get; set; }
         public string StringValue { get; set; }
         public bool IsConverted { get; set; }
     }
 
-    /// <summary>A document that shows in a tab.</summary>
-    public interface ITabbedDocument
-    {
-    }
-
     public enum eButtonDisplay { Always, OnFocus, NotEmpty }
     public enum eButtonPosition { Left, Right }
 
-    /// <summary>The licence provider of the library's controls. No key exists for the stand-in: it refuses.</summary>
+    /// <summary>The licence provider of the library's controls, written like the parts' own providers: with no key
+    /// its check refuses.</summary>
     public class DotNetBarLicenseProvider : LicenseProvider
     {
         public override License GetLicense(LicenseContext context, Type type, object instance, bool allowExceptions)
         {
+            // At run time the caller gets a placeholder licence at once and the check runs on a background
+            // worker; at design time it runs here. With no key the check refuses.
+            if (context == null || context.UsageMode != LicenseUsageMode.Designtime)
+            {
+                var worker = new BackgroundWorker();
+                worker.DoWork += (sender, e) => e.Result = Refuse(type, instance, false);
+                worker.RunWorkerAsync();
+                return new PlaceholderLicense();
+            }
+            return Refuse(type, instance, allowExceptions);
+        }
+
+        private static License Refuse(Type type, object instance, bool allowExceptions)
+        {
             if (allowExceptions) throw new LicenseException(type, instance);
             return null;
         }
+
+        private sealed class PlaceholderLicense : License
+        {
+            public override string LicenseKey => "";
+            public override void Dispose() { }
+        }
     }
 
-    /// <summary>The licence provider of the library's tooltips. No key exists for the stand-in: it refuses.</summary>
+    /// <summary>The licence provider of the library's tooltips, like that of its controls.</summary>
     public class DotNetBarSuperTooltipLicenseProvider : DotNetBarLicenseProvider
     {
     }
@@ -470,6 +547,28 @@ namespace DevComponents.DotNetBar
     /// <summary>Localizes the library's own strings through its handlers.</summary>
     public static class LocalizationKeys
     {
+        public const string ColorPickerCaption = "colorpickercaption";
+        public const string ColorPickerDialogBlueLabel = "colorpickerdialogbluelabel";
+        public const string ColorPickerDialogCancelButton = "colorpickerdialogcancelbutton";
+        public const string ColorPickerDialogColorModelLabel = "colorpickerdialogcolormodellabel";
+        public const string ColorPickerDialogCurrentColorLabel = "colorpickerdialogcurrentcolorlabel";
+        public const string ColorPickerDialogCustomColorsLabel = "colorpickerdialogcustomcolorslabel";
+        public const string ColorPickerDialogGreenLabel = "colorpickerdialoggreenlabel";
+        public const string ColorPickerDialogNewColorLabel = "colorpickerdialognewcolorlabel";
+        public const string ColorPickerDialogOKButton = "colorpickerdialogokbutton";
+        public const string ColorPickerDialogRedLabel = "colorpickerdialogredlabel";
+        public const string ColorPickerDialogRgbLabel = "colorpickerdialogrgblabel";
+        public const string ColorPickerDialogStandardColorsLabel = "colorpickerdialogstandardcolorslabel";
+        public const string ColorPickerMoreColorsMenuItem = "colorpickermorecolorsmenuitem";
+        public const string ColorPickerStandardColorsLabel = "colorpickerstandardcolorslabel";
+        public const string ColorPickerTabCustom = "colorpickertabcustom";
+        public const string ColorPickerTabStandard = "colorpickertabstandard";
+        public const string SuperGridGroupByWaterMarkText = "supergridgroupbywatermarktext";
+        public const string WizardBackButton = "wizardbackbutton";
+        public const string WizardNextButton = "wizardnextbutton";
+        public const string WizardFinishButton = "wizardfinishbutton";
+        public const string WizardCancelButton = "wizardcancelbutton";
+        public const string WizardHelpButton = "wizardhelpbutton";
         public static event LocalizeStringEventHandler LocalizeString;
         internal static string Localize(string key, string text)
         {

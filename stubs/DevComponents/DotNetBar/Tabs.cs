@@ -254,5 +254,8 @@ namespace DevComponents.DotNetBar
     /// <summary>A strip of tabs.</summary>
     public class TabStrip : TabHostControl
     {
+        public new TabItem SelectedTab { get => base.SelectedTab as TabItem; set => base.SelectedTab = value; }
+        public eTabCloseButtonPosition CloseButtonPosition { get; set; }
+        public bool CloseButtonVisible { get; set; }
     }
 }

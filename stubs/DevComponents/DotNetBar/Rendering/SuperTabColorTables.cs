@@ -44,6 +44,7 @@ namespace DevComponents.DotNetBar.Rendering
         public SuperTabItemStateColorTable Normal { get; set; }
         public SuperTabItemStateColorTable Selected { get; set; }
         public SuperTabItemStateColorTable MouseOver { get; set; }
+        public SuperTabItemStateColorTable Disabled { get; set; } = new SuperTabItemStateColorTable();
     }
 
     public class SuperTabItemColorTable
