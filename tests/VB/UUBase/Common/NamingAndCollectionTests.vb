@@ -2,6 +2,7 @@ Imports System.ComponentModel
 Imports System.IO
 Imports UUBase.Common.BindingList
 Imports UUBase.Common.DataStructures
+Imports UUBase.Common.Math.Geometry
 Imports UUBase.Common.Names
 Imports UUBase.Common.Sorting
 
@@ -47,6 +48,18 @@ Namespace UUBase.Common
             Assert.True(read.Equals(names))
             Assert.Equal("H4", read.GetNextName())
             Assert.False(read.Equals(New SequentialNamingConvention() With {.Prefix = "H"}))
+        End Sub
+
+        <Fact>
+        Public Sub RingNamesSkipTakenNamesAndComeFromThePointWithKeywords()
+            Dim rings As New RingNamingConvention(New SequentialNamingConvention() With {.Prefix = "R"})
+            Assert.Equal("R3", rings.GetUniqueNextName(New Point3(1, 2, 3), {"R1", "R2", Nothing}))
+            Assert.Equal("R4", rings.GetNextName(New Point3(1, 2, 3)))
+
+            Dim located As New RingNamingConvention(New SequentialNamingConvention() With {.Prefix = "E{x}-", .Suffix = "{Z}"})
+            Assert.True(located.ContainsKeywords)
+            Assert.Equal("E101-3", located.GetNextName(New Point3(100.6, 5, 3.2)))
+            Assert.Equal("E101-3_2", located.GetUniqueNextName(New Point3(100.6, 5, 3.2), {"E101-3"}))
         End Sub
 
         <Fact>
