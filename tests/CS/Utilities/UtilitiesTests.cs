@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Drawing;
 using System.IO;
+using System.Linq;
 using System.Windows.Forms;
 using calmeZo.Utilities.Colors;
 using calmeZo.Utilities.Extensions;
@@ -128,7 +129,8 @@ namespace Tests.Utilities
             LogManager.GetDefaultContextLogger().Information("started");
             LogManager.Configuration = null;
 
-            var lines = File.ReadAllLines(logFile);
+            // Other tests may log through the same shared logger meanwhile: only these two lines are ours.
+            var lines = File.ReadAllLines(logFile).Where(l => l.StartsWith("Tests.") || l.StartsWith("MainForm:"));
             Assert.Equal(new[] { "Tests.Utilities.LogManagerTests: ring \"R1\" saved", "MainForm: started" }, lines);
             Directory.Delete(folder, true);
         }
