@@ -46,6 +46,9 @@ namespace DevComponents.AdvTree
         public NodeTreeDisplay NodeDisplay { get; }
 
         public string LicenseKey { get; set; }
+
+        /// <summary>The context menu bar that holds the menus of the nodes (Node.ContextMenu).</summary>
+        public ContextMenuBar ContextMenuBar { get; set; }
         public bool MultiSelect { get; set; }
         public eMultiSelectRule MultiSelectRule { get; set; }
         public eSelectionStyle SelectionBoxStyle { get; set; } = eSelectionStyle.HighlightCells;

@@ -387,7 +387,7 @@ namespace DevComponents.AdvTree
         public int Relative { get; set; }
         public bool AutoSize { get; set; }
         public eColumnAutoSizeMode AutoSizeMode { get; set; }
-        public int AutoSizeMinHeader { get; set; }
+        public bool AutoSizeMinHeader { get; set; }
     }
 
     /// <summary>The lines drawn between nodes.</summary>

@@ -71,41 +71,6 @@ namespace DevComponents.DotNetBar.SuperGrid
             value == null || value is DBNull ? 0.0 : value is string s ? (double.TryParse(s, out var d) ? d : 0.0) : Convert.ToDouble(value);
     }
 
-    /// <summary>Text editor (the default editor of a column).</summary>
-    public class GridTextBoxXEditControl : TextBox, IGridCellEditControl
-    {
-        public GridTextBoxXEditControl() { BorderStyle = BorderStyle.None; TextChanged += (s, e) => EditorSupport.Changed(this); }
-
-        public virtual object EditorValue { get => Text; set => Text = Convert.ToString(value); }
-        public virtual Type EditorValueType => typeof(string);
-
-        #region common members
-        public GridCell EditorCell { get; set; }
-        public Bitmap EditorCellBitmap { get; set; }
-        public EditorPanel EditorPanel { get; set; }
-        public bool SuspendUpdate { get; set; }
-        public virtual bool EditorValueChanged { get; set; }
-        public virtual CellEditMode CellEditMode => CellEditMode.InPlace;
-        public virtual bool CanInterrupt => true;
-        public virtual StretchBehavior StretchBehavior => StretchBehavior.Both;
-        public virtual ValueChangeBehavior ValueChangeBehavior => ValueChangeBehavior.InvalidateRender;
-        public virtual string EditorFormattedValue => EditorSupport.Formatted(this);
-        public virtual void InitializeContext(GridCell cell, CellVisualStyle style) => EditorSupport.Initialize(this, cell);
-        public virtual Size GetProposedSize(Graphics g, GridCell cell, CellVisualStyle style, Size constraintSize) => PreferredSize;
-        public virtual bool BeginEdit(bool selectAll) { if (selectAll) SelectAll(); return true; }
-        public virtual bool EndEdit() => true;
-        public virtual bool CancelEdit() => true;
-        public virtual void CellRender(Graphics g) => EditorCell?.CellRender(this, g);
-        public virtual void CellKeyDown(KeyEventArgs e) { }
-        public virtual bool WantsInputKey(Keys key, bool gridWantsKey) => !gridWantsKey;
-        public virtual void OnCellMouseMove(MouseEventArgs e) { }
-        public virtual void OnCellMouseEnter(EventArgs e) { }
-        public virtual void OnCellMouseLeave(EventArgs e) { }
-        public virtual void OnCellMouseUp(MouseEventArgs e) { }
-        public virtual void OnCellMouseDown(MouseEventArgs e) { }
-        #endregion
-    }
-
     /// <summary>Whole-number editor with up and down buttons.</summary>
     public class GridNumericUpDownEditControl : NumericUpDown, IGridCellEditControl
     {

@@ -651,6 +651,7 @@ namespace DevComponents.DotNetBar.SuperGrid
         public bool IsDetailRow { get; internal set; }
         public bool RowDirty { get; set; }
         public string InfoText { get; set; }
+        public string RowHeaderText { get; set; }
         public object EditState { get; set; }
 
         public int Height { get => _height > 0 ? _height : GridPanel?.DefaultRowHeight ?? 20; set => _height = value; }

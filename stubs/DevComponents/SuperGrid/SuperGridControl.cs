@@ -300,6 +300,8 @@ namespace DevComponents.DotNetBar.SuperGrid
                     g.DrawRectangle(SystemPens.ControlDark, rh);
                     if (panel.CheckBoxes && row.ShowCheckBox)
                         ControlPaint.DrawCheckBox(g, rh.X + 3, rh.Y + (rh.Height - 13) / 2, 13, 13, row.Checked ? ButtonState.Checked : ButtonState.Normal);
+                    else if (!string.IsNullOrEmpty(row.RowHeaderText))
+                        TextRenderer.DrawText(g, row.RowHeaderText, Font, rh, ForeColor, TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis);
                 }
                 var cells = row.Cells;
                 for (int i = 0; i < cells.Count && i < panel.Columns.Count; i++)
