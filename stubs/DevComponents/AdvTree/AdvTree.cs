@@ -142,7 +142,7 @@ namespace DevComponents.AdvTree
 
         private void BindNodes()
         {
-            var list = _dataSource == null ? null : ListBindingHelper.GetList(_dataSource) as System.Collections.IList;
+            var list = _dataSource == null ? null : DotNetBar.SuperGrid.ListHelper.GetList(_dataSource);
             BeginUpdate();
             try
             {
@@ -165,7 +165,7 @@ namespace DevComponents.AdvTree
 
         private void RefreshBoundNode(int index)
         {
-            var list = ListBindingHelper.GetList(_dataSource) as System.Collections.IList;
+            var list = DotNetBar.SuperGrid.ListHelper.GetList(_dataSource);
             if (list == null || index < 0 || index >= list.Count || index >= Nodes.Count) return;
             FillNode(Nodes[index], list[index], Members);
         }

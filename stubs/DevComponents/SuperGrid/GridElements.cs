@@ -240,26 +240,28 @@ namespace DevComponents.DotNetBar.SuperGrid
                 if (_boundList != null) { RowList.Clear(); _boundList = null; }
                 return;
             }
-            _boundList = ListBindingHelper.GetList(_dataSource, _dataMember) as IList;
+            _boundList = ListHelper.GetList(_dataSource, _dataMember);
             if (_boundList is IBindingList bl) bl.ListChanged += OnListChanged;
             else if (_boundList is INotifyCollectionChanged nc) nc.CollectionChanged += OnCollectionChanged;
 
             if (AutoGenerateColumns)
             {
-                foreach (PropertyDescriptor pd in ListBindingHelper.GetListItemProperties(_dataSource, _dataMember, null))
+                foreach (PropertyDescriptor pd in ListHelper.GetItemProperties(_boundList))
                 {
                     if (Columns.Any(c => c.DataPropertyName == pd.Name || c.Name == pd.Name)) continue;
                     Columns.Add(new GridColumn(pd.Name) { HeaderText = pd.DisplayName, DataPropertyName = pd.Name, ReadOnly = pd.IsReadOnly });
                 }
             }
 
+            // Rows of items still in the list are kept, so that references to them stay good.
+            var old = AllRows().Where(r => r.DataItem != null).GroupBy(r => r.DataItem).ToDictionary(g => g.Key, g => new Queue<GridRow>(g));
             _selected.Clear();
             _activeRow = null;
             _activeCell = null;
             RowList.Clear();
             if (_boundList != null)
                 foreach (var item in _boundList)
-                    RowList.Add(new GridRow { DataItem = item });
+                    RowList.Add(item != null && old.TryGetValue(item, out var q) && q.Count > 0 ? q.Dequeue() : new GridRow { DataItem = item });
             foreach (GridRow r in RowList)
             {
                 if (selectedItems.Contains(r.DataItem)) _selected.Add(r);
@@ -301,7 +303,7 @@ namespace DevComponents.DotNetBar.SuperGrid
             if (_boundList is IBindingList bl && bl.AllowNew) { item = bl.AddNew(); (bl as ICancelAddNew)?.EndNew(bl.IndexOf(item)); }
             else if (_boundList != null && !_boundList.IsFixedSize && !_boundList.IsReadOnly)
             {
-                var type = ListBindingHelper.GetListItemType(_boundList);
+                var type = ListHelper.GetItemType(_boundList);
                 if (type == null || type.GetConstructor(Type.EmptyTypes) == null) return null;
                 item = Activator.CreateInstance(type);
                 _boundList.Add(item);
@@ -316,7 +318,7 @@ namespace DevComponents.DotNetBar.SuperGrid
             if (item == null || string.IsNullOrEmpty(name)) return null;
             if (item is ICustomTypeDescriptor || _boundList == null)
                 return TypeDescriptor.GetProperties(item).Find(name, false);
-            return ListBindingHelper.GetListItemProperties(_boundList).Find(name, false)
+            return ListHelper.GetItemProperties(_boundList).Find(name, false)
                    ?? TypeDescriptor.GetProperties(item).Find(name, false);
         }
 
@@ -833,6 +835,37 @@ namespace DevComponents.DotNetBar.SuperGrid
 
 
         public bool BeginEdit(bool selectAll) => SuperGrid?.StartEdit(this, selectAll) ?? false;
+    }
+
+    /// <summary>The list a data source stands for, and the properties of its items.</summary>
+    internal static class ListHelper
+    {
+        internal static IList GetList(object dataSource, string dataMember = null)
+        {
+            var source = dataSource is IListSource ls ? ls.GetList() : dataSource;
+            if (!string.IsNullOrEmpty(dataMember) && source != null)
+            {
+                var pd = (source is ITypedList tl ? tl.GetItemProperties(null) : TypeDescriptor.GetProperties(source)).Find(dataMember, true);
+                var first = source is IList l && l.Count > 0 ? l[0] : source;
+                if (pd != null && first != null) source = pd.GetValue(first);
+                if (source is IListSource inner) source = inner.GetList();
+            }
+            return source as IList;
+        }
+
+        internal static Type GetItemType(IList list)
+        {
+            var generic = list?.GetType().GetInterfaces().FirstOrDefault(i => i.IsGenericType && i.GetGenericTypeDefinition() == typeof(IList<>));
+            if (generic != null) return generic.GetGenericArguments()[0];
+            return list != null && list.Count > 0 ? list[0]?.GetType() : null;
+        }
+
+        internal static PropertyDescriptorCollection GetItemProperties(IList list)
+        {
+            if (list is ITypedList tl) return tl.GetItemProperties(null);
+            var type = GetItemType(list);
+            return type == null ? PropertyDescriptorCollection.Empty : TypeDescriptor.GetProperties(type);
+        }
     }
 
     internal static class GridRowExtensions
