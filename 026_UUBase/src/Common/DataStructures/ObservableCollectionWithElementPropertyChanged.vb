@@ -7,7 +7,8 @@ Namespace Common.DataStructures
     ''' An observable collection that also passes on the PropertyChanged of its elements: while an
     ''' element that raises PropertyChanged is in the collection, each change raises
     ''' ElementPropertyChanged with the element and the property's name. An element held twice
-    ''' passes each change on twice.
+    ''' passes each change on twice. Clearing raises NotifyCollectionAboutToBeReset while the
+    ''' elements are still there, as the Reset that follows names none of them.
     ''' </summary>
     Public Class ObservableCollectionWithElementPropertyChanged(Of T)
         Inherits ObservableCollection(Of T)
@@ -25,6 +26,7 @@ Namespace Common.DataStructures
         End Class
 
         Public Event ElementPropertyChanged(sender As Object, e As ElementPropertyChangedEventArgs)
+        Public Event NotifyCollectionAboutToBeReset(sender As Object, e As EventArgs)
 
         Public Sub New()
             MyBase.New()
@@ -53,6 +55,11 @@ Namespace Common.DataStructures
             RaiseEvent ElementPropertyChanged(Me, e)
         End Sub
 
+        ''' <summary>Raises PropertyChanged for a property of the collection itself.</summary>
+        Protected Overloads Sub OnPropertyChanged(propertyName As String)
+            OnPropertyChanged(New PropertyChangedEventArgs(propertyName))
+        End Sub
+
         Protected Overrides Sub InsertItem(index As Integer, item As T)
             MyBase.InsertItem(index, item)
             Watch(item)
@@ -70,6 +77,7 @@ Namespace Common.DataStructures
         End Sub
 
         Protected Overrides Sub ClearItems()
+            RaiseEvent NotifyCollectionAboutToBeReset(Me, EventArgs.Empty)
             For Each element As T In Me
                 Unwatch(element)
             Next

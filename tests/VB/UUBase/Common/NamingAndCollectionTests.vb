@@ -63,7 +63,7 @@ Namespace UUBase.Common
         End Sub
 
         <Fact>
-        Public Sub ElementChangeIsRaisedThroughItsCollectionUntilRemoved()
+        Public Sub ElementChangeIsRaisedThroughItsCollectionUntilRemovedOrCleared()
             Dim first As New Item(), second As New Item()
             Dim collection As New ObservableCollectionWithElementPropertyChanged(Of Item)({first, second})
             Dim raised As New List(Of Tuple(Of Object, Item, String))
@@ -75,7 +75,12 @@ Namespace UUBase.Common
             collection(0) = second
             first.Change("Name")
             second.Change("Name")
+            Dim heldAtReset = -1
+            AddHandler collection.NotifyCollectionAboutToBeReset, Sub(sender, e) heldAtReset = collection.Count
+            collection.Clear()
+            second.Change("Name")
 
+            Assert.Equal(1, heldAtReset)
             Assert.Equal(2, raised.Count)
             Assert.Same(collection, raised(0).Item1)
             Assert.Same(second, raised(0).Item2)
