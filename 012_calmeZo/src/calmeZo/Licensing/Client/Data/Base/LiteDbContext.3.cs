@@ -1,9 +1,6 @@
 using LiteDB;
 using Serilog;
-using calmeZo.Licensing.Client.Data.Base.Enums;
-using calmeZo.Licensing.Client.Data.Base.Helpers;
 using calmeZo.Licensing.Client.Data.Base.Interfaces;
-using calmeZo.Licensing.Common.Exceptions;
 using calmeZo.Licensing.Common.Resources;
 using calmeZo.Licensing.Models.Schema;
 using calmeZo.Utilities.Extensions;
@@ -109,13 +106,13 @@ namespace calmeZo.Licensing.Client.Data.Base
         {
             lock (syncRoot)
             {
-                if (DbRegion.FindById(region.Id) != null)
+                if (regions.FindById(region.Id) != null)
                 {
-                    DbRegion.Update(region);
+                    regions.Update(region);
                 }
                 else
                 {
-                    DbRegion.Insert(region);
+                    regions.Insert(region);
                 }
 
                 database.Commit();
