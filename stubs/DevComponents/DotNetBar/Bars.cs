@@ -117,7 +117,6 @@ namespace DevComponents.DotNetBar
         public bool CanCustomize { get; set; } = true;
         public bool CloseSingleTab { get; set; }
         public bool AlwaysDisplayDockTab { get; set; }
-        public bool AutoHide { get; set; }
         public int AutoHideAnimationTime { get; set; }
         public bool AutoSyncBarCaption { get; set; }
         public bool AutoCreateCaptionMenu { get; set; } = true;
@@ -217,7 +216,6 @@ namespace DevComponents.DotNetBar
         public ElementStyle TitleStyle { get; } = new ElementStyle();
         public ElementStyle TitleStyleMouseOver { get; } = new ElementStyle();
         public bool TitleVisible { get => caption.Visible; set => caption.Visible = value; }
-        public Image OverflowButtonImage { get; set; }
         public bool AutoSizeIncludesTitle { get; set; }
         public bool BackgroundHoverEnabled { get; set; } = true;
         public ElementStyle BackgroundMouseOverStyle { get; } = new ElementStyle();
@@ -243,13 +241,16 @@ namespace DevComponents.DotNetBar
             control.ContextMenuStrip = menu;
         }
 
-        public BaseItem GetContextMenuEx(Control control) => null;
+    }
+
+    /// <summary>A form that may hold a ribbon.</summary>
+    public class RibbonForm : Form
+    {
     }
 
     /// <summary>A form with a ribbon.</summary>
-    public class Office2007RibbonForm : Form
+    public class Office2007RibbonForm : RibbonForm
     {
-        public bool EnableGlass { get; set; }
         public string TitleText { get; set; }
     }
 
@@ -259,23 +260,16 @@ namespace DevComponents.DotNetBar
         public RibbonControl() { }
         public bool AutoExpand { get; set; } = true;
         public bool CanCustomize { get; set; } = true;
-        public bool CaptionVisible { get; set; }
         public Font CaptionFont { get; set; }
-        public int CaptionHeight { get; set; }
         public bool Expanded { get; set; } = true;
-        public bool KeyTipsEnabled { get; set; } = true;
-        public bool MdiSystemItemVisible { get; set; }
-        public bool UseCustomizeDialog { get; set; }
         public bool FadeEffect { get; set; }
         public eDotNetBarStyle Style { get; set; }
         public ElementStyle BackgroundStyle { get; } = new ElementStyle();
-        public SubItemsCollection QuickToolbarItems { get; } = new SubItemsCollection((BaseItem)null);
         public RibbonTabItem SelectedRibbonTabItem
         {
             get => SelectedTab as RibbonTabItem;
             set => SelectedTab = value;
         }
-        public ContextMenuBar GlobalContextMenuBar { get; set; }
         public Bar SystemText { get; set; }
     }
 
@@ -284,11 +278,7 @@ namespace DevComponents.DotNetBar
     {
         public RibbonTabItem() { }
         public RibbonPanel Panel { get => AttachedControl as RibbonPanel; set => AttachedControl = value; }
-        public eRibbonTabColor ColorTable { get; set; }
-        public string Group { get; set; }
     }
-
-    public enum eRibbonTabColor { Default, Magenta, Orange, Green }
 
     /// <summary>The panel of a ribbon tab, holding ribbon bars.</summary>
     public class RibbonPanel : PanelControl
@@ -314,6 +304,5 @@ namespace DevComponents.DotNetBar
         public bool AutoScroll { get; set; }
         public bool ReserveLeftSpace { get; set; }
         public eOrientation LayoutOrientation { get; set; }
-        public bool MultiLine { get; set; }
     }
 }

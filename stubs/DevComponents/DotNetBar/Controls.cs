@@ -253,7 +253,6 @@ namespace DevComponents.DotNetBar.Controls
         public Color CanvasColor { get; set; }
         public bool DrawTitleBox { get; set; } = true;
         public Color DisabledBackColor { get; set; }
-        public bool IsShadowEnabled { get; set; }
     }
 
     /// <summary>A text box.</summary>
@@ -264,8 +263,6 @@ namespace DevComponents.DotNetBar.Controls
         public string WatermarkText { get; set; }
         public bool WatermarkEnabled { get; set; } = true;
         public Color WatermarkColor { get; set; }
-        public Font WatermarkFont { get; set; }
-        public eWatermarkBehavior WatermarkBehavior { get; set; }
         public Color DisabledBackColor { get; set; }
         public bool PreventEnterBeep { get; set; }
         public bool AutoSelectAll { get; set; }
@@ -281,8 +278,6 @@ namespace DevComponents.DotNetBar.Controls
             if (AutoSelectAll) SelectAll();
         }
     }
-
-    public enum eWatermarkBehavior { HideOnFocus, HideNonEmpty }
 
     /// <summary>A check box, or a radio button when its style says so.</summary>
     public class CheckBoxX : CheckBox
@@ -329,9 +324,6 @@ namespace DevComponents.DotNetBar.Controls
         public string WatermarkText { get; set; }
         public bool WatermarkEnabled { get; set; } = true;
         public Color DisabledBackColor { get; set; }
-        public Color DisabledForeColor { get; set; }
-        public bool FocusHighlightEnabled { get; set; }
-        public bool RenderBorder { get; set; }
         public bool FocusCuesEnabled { get; set; } = true;
         public bool PopupCloseButtonVisible { get; set; }
 

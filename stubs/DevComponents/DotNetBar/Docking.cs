@@ -47,24 +47,6 @@ namespace DevComponents.DotNetBar
     /// <summary>The documents area of a dock site.</summary>
     public class DocumentDockContainer
     {
-        public DocumentDockContainer() { }
-        public DocumentDockContainer(DocumentBaseContainer[] documents, eOrientation orientation)
-        {
-            Documents.AddRange(documents); Orientation = orientation;
-        }
-        public List<DocumentBaseContainer> Documents { get; } = new List<DocumentBaseContainer>();
-        public eOrientation Orientation { get; set; }
-    }
-
-    public class DocumentBaseContainer
-    {
-    }
-
-    /// <summary>A bar placed in a document container.</summary>
-    public class DocumentBarContainer : DocumentBaseContainer
-    {
-        public DocumentBarContainer(Bar bar, int width, int height) { Bar = bar; }
-        public Bar Bar { get; }
     }
 
     /// <summary>A panel docked to a side of the form, showing the bars docked to it.</summary>

@@ -69,7 +69,6 @@ namespace DevComponents.DotNetBar
         {
             Host.KeyDown += (s, e) => KeyDown?.Invoke(this, e);
             Host.KeyUp += (s, e) => KeyUp?.Invoke(this, e);
-            Host.TextChanged += (s, e) => InputTextChanged?.Invoke(this);
         }
         public TextBoxItem(string name) : this() { Name = name; }
 
@@ -82,10 +81,7 @@ namespace DevComponents.DotNetBar
 
         public event KeyEventHandler KeyDown;
         public event KeyEventHandler KeyUp;
-        public event TextBoxItemTextChangedEventHandler InputTextChanged;
     }
-
-    public delegate void TextBoxItemTextChangedEventHandler(object sender);
 
     /// <summary>A slider (track bar) among the items.</summary>
     public class SliderItem : HostItem<TrackBar>

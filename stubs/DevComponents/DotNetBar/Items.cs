@@ -199,7 +199,6 @@ namespace DevComponents.DotNetBar
         public int SubItemsExpandWidth { get; set; }
         public ePopupSide PopupSide { get; set; }
         public eMenuVisibility MenuVisibility { get; set; }
-        public bool PersonalizedMenus { get; set; }
         public bool SplitButton { get; set; }
         public eButtonColor ColorTable { get; set; }
         public List<eShortcut> Shortcuts { get; } = new List<eShortcut>();
@@ -301,7 +300,6 @@ namespace DevComponents.DotNetBar
     {
         public ItemContainer() { }
         public eOrientation LayoutOrientation { get; set; }
-        public bool MultiLine { get; set; }
         public eHorizontalItemsAlignment HorizontalItemAlignment { get; set; }
         public eVerticalItemsAlignment VerticalItemAlignment { get; set; }
         public int ItemSpacing { get; set; }
@@ -327,8 +325,6 @@ namespace DevComponents.DotNetBar
     /// <summary>A gallery: items shown in their container's place.</summary>
     public class GalleryContainer : ItemContainer
     {
-        public bool EnableGalleryPopup { get; set; } = true;
-        public bool StretchGallery { get; set; }
         public Size DefaultSize { get; set; }
         private readonly Dictionary<BaseItem, object> groups = new Dictionary<BaseItem, object>();
         public void SetGalleryGroup(BaseItem item, object group) { groups[item] = group; }
@@ -376,13 +372,10 @@ namespace DevComponents.DotNetBar
             {
                 if (isChecked == value) return;
                 var e = new CheckBoxChangeEventArgs(this, value, eEventSource.Code);
-                CheckedChanging?.Invoke(this, e);
-                if (e.Cancel) return;
                 isChecked = value; Refresh();
                 CheckedChanged?.Invoke(this, e);
             }
         }
-        public event CheckBoxChangeEventHandler CheckedChanging;
         public event CheckBoxChangeEventHandler CheckedChanged;
 
         protected override void OnClick(EventArgs e)

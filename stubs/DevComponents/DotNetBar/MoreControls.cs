@@ -278,8 +278,6 @@ namespace DevComponents.DotNetBar
         internal Wizard Wizard;
         public bool AntiAlias { get; set; }
         public bool InteriorPage { get; set; } = true;
-        public string PageTitle { get; set; }
-        public string PageDescription { get; set; }
         public eDotNetBarStyle ColorSchemeStyle { get; set; }
         public eWizardButtonState BackButtonEnabled { get => backEnabled; set { backEnabled = value; Wizard?.UpdateButtons(); } }
         public eWizardButtonState BackButtonVisible { get => backVisible; set { backVisible = value; Wizard?.UpdateButtons(); } }
@@ -586,6 +584,47 @@ namespace DevComponents.DotNetBar
         public string Key { get; }
         public string LocalizedValue { get; set; }
         public bool Handled { get; set; }
+    }
+
+    public enum eAlertClosureSource { Timeout, CloseButton, AlertClicked, Code }
+
+    /// <summary>A message shown in a small window at a corner of the screen; clicking its text raises the link
+    /// handler given.</summary>
+    public static class DesktopAlert
+    {
+        public static bool TextMarkupEnabled { get; set; }
+        public static bool PlaySound { get; set; }
+
+        public static void Show(string text, Image image, eDesktopAlertColor color, eAlertPosition position, int autoCloseTimeOut,
+            int alertId, Action<int, eAlertClosureSource> alertClosed, MarkupLinkClickEventHandler markupLinkClick)
+        {
+            var f = new Form
+            {
+                FormBorderStyle = FormBorderStyle.FixedToolWindow, ShowInTaskbar = false, TopMost = true,
+                StartPosition = FormStartPosition.Manual, Size = new Size(360, 110)
+            };
+            if (image != null) f.Controls.Add(new PictureBox { Image = image, Dock = DockStyle.Left, Width = image.Width + 8, SizeMode = PictureBoxSizeMode.CenterImage });
+            var link = new LinkLabel { Text = text, Dock = DockStyle.Fill, Padding = new Padding(6) };
+            link.Click += (s, e) =>
+            {
+                markupLinkClick?.Invoke(f, new MarkupLinkClickEventArgs("", ""));
+                alertClosed?.Invoke(alertId, eAlertClosureSource.AlertClicked);
+                f.Close();
+            };
+            f.Controls.Add(link);
+            link.BringToFront();
+            var area = Screen.PrimaryScreen.WorkingArea;
+            f.Location = new Point(position == eAlertPosition.TopLeft || position == eAlertPosition.BottomLeft ? area.Left : area.Right - f.Width,
+                position == eAlertPosition.TopLeft || position == eAlertPosition.TopRight ? area.Top : area.Bottom - f.Height);
+            if (PlaySound) System.Media.SystemSounds.Asterisk.Play();
+            if (autoCloseTimeOut > 0)
+            {
+                var t = new Timer { Interval = autoCloseTimeOut * 1000 };
+                t.Tick += (s, e) => { t.Dispose(); if (!f.IsDisposed) { alertClosed?.Invoke(alertId, eAlertClosureSource.Timeout); f.Close(); } };
+                t.Start();
+            }
+            f.Show();
+        }
     }
 
     /// <summary>Short messages shown over a control for a few seconds.</summary>

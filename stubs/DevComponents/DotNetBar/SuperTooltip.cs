@@ -52,10 +52,6 @@ namespace DevComponents.DotNetBar
         public bool IgnoreFormActiveState { get; set; }
         public int HoverDelayMultiplier { get; set; } = 1;
         public int DelayTooltipHideDuration { get; set; }
-        public bool ShowTooltipImmediately { get; set; }
-        public bool PositionBelowControl { get; set; } = true;
-        public Size MinimumTooltipSize { get; set; }
-        public Color TooltipDefaultColor { get; set; }
 
         public event MarkupLinkClickEventHandler MarkupLinkClick;
 
@@ -67,8 +63,6 @@ namespace DevComponents.DotNetBar
             if (item is Control c) tip.SetToolTip(c, info?.ToString());
             else if (item is BaseItem b) b.Tooltip = info?.ToString();
         }
-
-        public SuperTooltipInfo GetSuperTooltip(object item) => infos.TryGetValue(item, out var i) ? i : null;
 
         public void ShowTooltip(object item)
         {
@@ -98,7 +92,5 @@ namespace DevComponents.DotNetBar
 
         public static void ChangeStyle(eStyle style, Color colorTint) { Style = style; ColorTint = colorTint; }
 
-        public eStyle ManagerStyle { get => Style; set => Style = value; }
-        public Color ManagerColorTint { get => ColorTint; set => ColorTint = value; }
     }
 }

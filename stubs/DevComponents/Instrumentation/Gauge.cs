@@ -177,12 +177,6 @@ namespace DevComponents.Instrumentation
         public int BorderWidth { get; set; }
     }
 
-    public class GaugePointerChangedEventArgs : EventArgs
-    {
-        public GaugePointerChangedEventArgs(GaugePointer pointer) { Pointer = pointer; }
-        public GaugePointer Pointer { get; }
-    }
-
     /// <summary>A gauge of linear scales.</summary>
     public class GaugeControl : Control, ISupportInitialize
     {
@@ -198,15 +192,12 @@ namespace DevComponents.Instrumentation
         public GaugeFrame Frame { get; } = new GaugeFrame();
         public string LicenseKey { get; set; }
 
-        public event EventHandler<GaugePointerChangedEventArgs> PointerValueChanged;
-
         public void BeginInit() { }
         public void EndInit() { Invalidate(); }
 
         internal void OnPointerValueChanged(GaugePointer p)
         {
             Invalidate();
-            PointerValueChanged?.Invoke(this, new GaugePointerChangedEventArgs(p));
         }
 
         private Rectangle Track => new Rectangle(6, Height / 3, Math.Max(1, Width - 12), Math.Max(1, Height / 3));

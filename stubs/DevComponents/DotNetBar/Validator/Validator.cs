@@ -86,7 +86,6 @@ namespace DevComponents.DotNetBar.Validator
 
         public void SetValidator1(Control c, ValidatorBase v) { Set(c, v); }
         public void SetValidator2(Control c, ValidatorBase v) { Set(c, v); }
-        public void SetValidator3(Control c, ValidatorBase v) { Set(c, v); }
 
         private void Set(Control c, ValidatorBase v)
         {
