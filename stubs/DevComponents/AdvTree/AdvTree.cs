@@ -56,21 +56,17 @@ namespace DevComponents.AdvTree
         public bool DoubleClickTogglesNode { get; set; } = true;
         public bool DragDropEnabled { get; set; } = true;
         public bool GridColumnLines { get; set; } = true;
-        public bool GridRowLines { get; set; }
         public bool HotTracking { get; set; }
         public bool CellEdit { get; set; }
-        public bool CheckBoxImageChecked { get; set; }
         public bool ExpandButtonVisible { get; set; } = true;
         public eExpandButtonType ExpandButtonType { get; set; } = eExpandButtonType.Triangle;
         public string PathSeparator { get; set; } = "\\";
-        public int Indent { get; set; } = 16;
+        internal const int Indent = 16;
         public int ExpandWidth { get; set; } = 16;
-        public int NodeSpacing { get; set; } = 3;
+        private const int NodeSpacing = 3;
         public NodeConnector NodesConnector { get; set; }
         public ElementStyle NodeStyle { get; set; }
-        public ElementStyle NodeStyleSelected { get; set; }
         public ElementStyle BackgroundStyle { get; } = new ElementStyle();
-        public ElementStyle ColumnStyleNormal { get; set; }
         public eColorSchemeStyle ColorSchemeStyle { get; set; }
         public ImageList ImageList { get; set; }
         public bool MultiNodeDragDropAllowed { get; set; } = true;
@@ -179,7 +175,7 @@ namespace DevComponents.AdvTree
         }
 
         /// <summary>The node under the mouse and its cell under the mouse.</summary>
-        public Node HotNode { get; private set; }
+        internal Node HotNode { get; private set; }
         public Cell HotCell { get; private set; }
 
         public void BeginInit() { }
@@ -201,9 +197,7 @@ namespace DevComponents.AdvTree
         public event AdvTreeNodeCancelEventHandler BeforeNodeSelect;
         public event AdvTreeNodeEventHandler AfterNodeSelect;
         public event AdvTreeNodeEventHandler AfterNodeDeselect;
-        public event AdvTreeNodeCancelEventHandler BeforeExpand;
         public event AdvTreeNodeEventHandler AfterExpand;
-        public event AdvTreeNodeCancelEventHandler BeforeCollapse;
         public event AdvTreeNodeEventHandler AfterCollapse;
         public event AdvTreeCellBeforeCheckEventHandler BeforeCheck;
         public event AdvTreeCellEventHandler AfterCheck;
@@ -213,7 +207,6 @@ namespace DevComponents.AdvTree
         public event CellEditEventHandler AfterCellEditComplete;
         public event TreeNodeMouseEventHandler NodeClick;
         public event TreeNodeMouseEventHandler NodeDoubleClick;
-        public event TreeNodeMouseEventHandler NodeMouseDown;
         public event TreeNodeMouseEventHandler NodeMouseUp;
         public event TreeNodeMouseEventHandler NodeMouseEnter;
         public event TreeNodeMouseEventHandler NodeMouseLeave;
@@ -221,7 +214,6 @@ namespace DevComponents.AdvTree
         public event TreeNodeCollectionEventHandler AfterNodeRemove;
         public event TreeDragFeedbackEventHandler NodeDragFeedback;
         public event TreeDragDropEventHandler BeforeNodeDrop;
-        public event TreeDragDropEventHandler AfterNodeDrop;
 
         protected virtual void OnSelectionChanged(EventArgs e) => SelectionChanged?.Invoke(this, e);
         protected virtual void OnBeforeNodeSelect(AdvTreeNodeCancelEventArgs e) => BeforeNodeSelect?.Invoke(this, e);
@@ -265,14 +257,6 @@ namespace DevComponents.AdvTree
             var gone = SelectedNodes.Where(n => n.TreeControl != this).ToList();
             foreach (var n in gone) SelectedNodes.Remove(n);
             Invalidate();
-        }
-
-        /// <summary>Raises BeforeExpand or BeforeCollapse; true when cancelled.</summary>
-        internal bool DoBeforeExpandChange(Node node, bool expanded, eTreeAction action)
-        {
-            var e = new AdvTreeNodeCancelEventArgs(action, node);
-            (expanded ? BeforeExpand : BeforeCollapse)?.Invoke(this, e);
-            return e.Cancel;
         }
 
         internal void DoAfterExpandChange(Node node, bool expanded, eTreeAction action)
@@ -378,10 +362,6 @@ namespace DevComponents.AdvTree
                     foreach (var c in VisibleNodes(n.Nodes)) yield return c;
             }
         }
-
-        public Node FindNodeByText(string text) => AllNodes(Nodes).FirstOrDefault(n => n.Text == text);
-        public Node FindNodeByName(string name) => AllNodes(Nodes).FirstOrDefault(n => n.Name == name);
-        public Node FindNodeByDataKey(object key) => AllNodes(Nodes).FirstOrDefault(n => Equals(n.DataKey, key));
 
         public void ExpandAll() { foreach (var n in Nodes) n.ExpandAll(); }
         public void CollapseAll() { foreach (var n in Nodes) n.CollapseAll(); }
@@ -518,7 +498,6 @@ namespace DevComponents.AdvTree
                     renderer.DrawCellImage(ce);
                     renderer.DrawCellText(ce);
                 }
-                if (GridRowLines) g.DrawLine(SystemPens.ControlLight, 0, node.Bounds.Bottom - 1, full.Right, node.Bounds.Bottom - 1);
                 row++;
             }
             g.ResetTransform();
@@ -551,7 +530,6 @@ namespace DevComponents.AdvTree
             _mouseDownAt = e.Location;
             if (node == null) return;
             var pt = ToTree(e.Location);
-            NodeMouseDown?.Invoke(this, NodeArgs(node, e));
             node.InvokeNodeMouseDown(e);
             if (e.Button == MouseButtons.Left && node.ExpandPartBounds.Contains(pt)) { node.Toggle(eTreeAction.Mouse); _mouseDownNode = null; return; }
             var cell = node.Cells.FirstOrDefault(c => c.Bounds.Contains(pt) || c.CheckBoxBounds.Contains(pt));
@@ -757,14 +735,13 @@ namespace DevComponents.AdvTree
             if (node == null || !DragDropEnabled) return;
             var f = Feedback(e, node);
             if (f == null || !f.AllowDrop) return;
-            var drop = new TreeDragDropEventArgs(eTreeAction.Mouse, node, node.Parent, f.ParentNode) { InsertPosition = f.InsertPosition };
+            var drop = new TreeDragDropEventArgs(eTreeAction.Mouse, node, f.ParentNode) { InsertPosition = f.InsertPosition };
             BeforeNodeDrop?.Invoke(this, drop);
             if (drop.Cancel) return;
             node.Remove();
             var into = drop.NewParentNode?.Nodes ?? Nodes;
             into.Insert(Math.Min(Math.Max(0, drop.InsertPosition), into.Count), node);
             drop.NewParentNode?.Expand(eTreeAction.Mouse);
-            AfterNodeDrop?.Invoke(this, drop);
         }
 
         protected override void OnResize(EventArgs e)

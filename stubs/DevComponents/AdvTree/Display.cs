@@ -21,7 +21,6 @@ namespace DevComponents.AdvTree.Display
     {
         public NodeCellRendererEventArgs(Graphics g, Node node, Rectangle bounds, ElementStyle style, Cell cell) : base(g, node, bounds, style) { Cell = cell; }
         public Cell Cell { get; }
-        public Rectangle CellBounds => Cell.Bounds;
         public Font Font { get; set; }
         public Color TextColor { get; set; }
     }

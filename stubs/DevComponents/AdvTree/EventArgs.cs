@@ -13,7 +13,6 @@ namespace DevComponents.AdvTree
     public enum eNodeExpandVisibility { Auto, Visible, Hidden }
     public enum eColorSchemeStyle { Office2007, Office, VS2005, Metro }
     public enum eCellEditorType { Default, Custom, NumericInteger, NumericDouble, NumericCurrency, Date, Time, DateTime }
-    public enum eNodeConnectorType { Line, Curve }
     public enum eCellPartAlignment { Default, NearCenter, FarCenter, NearTop, CenterTop, FarTop, NearBottom, CenterBottom, FarBottom }
     public enum eColumnAutoSizeMode { Default, AllCells, ColumnHeader }
     public enum eSelectionMode { None, Single, Multiple }
@@ -70,12 +69,7 @@ namespace DevComponents.AdvTree
 
     public class TreeDragDropEventArgs : AdvTreeNodeCancelEventArgs
     {
-        public TreeDragDropEventArgs(eTreeAction action, Node node, Node oldParentNode, Node newParentNode) : base(action, node)
-        {
-            OldParentNode = oldParentNode;
-            NewParentNode = newParentNode;
-        }
-        public Node OldParentNode { get; }
+        public TreeDragDropEventArgs(eTreeAction action, Node node, Node newParentNode) : base(action, node) { NewParentNode = newParentNode; }
         public Node NewParentNode { get; set; }
         public int InsertPosition { get; set; }
     }

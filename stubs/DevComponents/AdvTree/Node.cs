@@ -64,7 +64,6 @@ namespace DevComponents.AdvTree
         public ElementStyle StyleSelected { get; set; }
         public ElementStyle StyleMouseOver { get; set; }
         public ElementStyle StyleExpanded { get; set; }
-        public ElementStyle StyleDisabled { get; set; }
 
         public Image Image { get => Cells[0].Images.Image; set => Cells[0].Images.Image = value; }
         public Image ImageExpanded { get => Cells[0].Images.ImageExpanded; set => Cells[0].Images.ImageExpanded = value; }
@@ -93,14 +92,12 @@ namespace DevComponents.AdvTree
         public int Index => Parent != null ? Parent.Nodes.IndexOf(this) : TreeControl?.Nodes.IndexOf(this) ?? -1;
         public int Level => Parent == null ? 0 : Parent.Level + 1;
         public bool IsSelected => TreeControl?.SelectedNodes.Contains(this) ?? false;
-        public bool IsMouseOver => TreeControl?.HotNode == this;
+        internal bool IsMouseOver => TreeControl?.HotNode == this;
         public Cell SelectedCell { get; set; }
 
         private NodeCollection Siblings => Parent?.Nodes ?? TreeControl?.Nodes;
         public Node NextNode { get { var s = Siblings; int i = Index; return s != null && i >= 0 && i + 1 < s.Count ? s[i + 1] : null; } }
         public Node PrevNode { get { var s = Siblings; int i = Index; return s != null && i > 0 ? s[i - 1] : null; } }
-        public Node FirstNode => Nodes.Count > 0 ? Nodes[0] : null;
-        public Node LastNode => Nodes.Count > 0 ? Nodes[Nodes.Count - 1] : null;
 
         public string FullPath
         {
@@ -120,8 +117,7 @@ namespace DevComponents.AdvTree
 
         public void Expand() => Expand(eTreeAction.Code);
         public void Collapse() => Collapse(eTreeAction.Code);
-        public void Toggle() => Toggle(eTreeAction.Code);
-        public void Toggle(eTreeAction action) { if (_expanded) Collapse(action); else Expand(action); }
+        internal void Toggle(eTreeAction action) { if (_expanded) Collapse(action); else Expand(action); }
 
         public void Expand(eTreeAction action) => SetExpanded(true, action);
         public void Collapse(eTreeAction action) => SetExpanded(false, action);
@@ -142,7 +138,6 @@ namespace DevComponents.AdvTree
         {
             if (_expanded == expanded) return;
             var tree = TreeControl;
-            if (tree != null && tree.DoBeforeExpandChange(this, expanded, action)) return;
             OnExpandChanging(expanded, action);
             _expanded = expanded;
             tree?.DoAfterExpandChange(this, expanded, action);
@@ -212,8 +207,6 @@ namespace DevComponents.AdvTree
 
         public Image Image { get => _image; set { _image = value; _cell.Invalidate(); } }
         public Image ImageExpanded { get => _imageExpanded; set { _imageExpanded = value; _cell.Invalidate(); } }
-        public Image ImageMouseOver { get; set; }
-        public Image ImageDisabled { get; set; }
         public int ImageIndex { get; set; } = -1;
         public eCellPartAlignment ImageAlignment { get; set; }
 
@@ -268,14 +261,12 @@ namespace DevComponents.AdvTree
         public ElementStyle StyleNormal { get; set; }
         public ElementStyle StyleSelected { get; set; }
         public ElementStyle StyleMouseOver { get; set; }
-        public ElementStyle StyleDisabled { get; set; }
         public eCellEditorType EditorType { get; set; }
-        public bool IsMouseOver => Parent?.TreeControl?.HotCell == this;
 
         public bool CheckBoxVisible { get; set; }
         public eCheckBoxStyle CheckBoxStyle { get; set; } = eCheckBoxStyle.CheckBox;
         public bool CheckBoxThreeState { get; set; }
-        public Rectangle CheckBoxBounds { get; internal set; }
+        internal Rectangle CheckBoxBounds { get; set; }
 
         public bool Checked { get => _checkState != CheckState.Unchecked; set => CheckState = value ? CheckState.Checked : CheckState.Unchecked; }
 
@@ -348,10 +339,7 @@ namespace DevComponents.AdvTree
         public bool Visible { get; set; } = true;
         public bool Editable { get; set; } = true;
         public bool SortingEnabled { get; set; } = true;
-        public bool StretchToFill { get; set; }
-        public int DisplayIndex { get; set; } = -1;
         public ElementStyle StyleNormal { get; set; }
-        public string StyleNormalName { get; set; }
         public eCellEditorType EditorType { get; set; }
         public Rectangle Bounds { get; internal set; }
         public Image Image { get; set; }
@@ -372,7 +360,7 @@ namespace DevComponents.AdvTree
                 {
                     var c = n.Cells[index];
                     int cw = TextRenderer.MeasureText(c.Text, tree.Font).Width + 8 + (c.Images.Image?.Width ?? 0) + (c.CheckBoxVisible ? 16 : 0);
-                    if (index == 0) cw += n.Level * tree.Indent + tree.ExpandWidth;
+                    if (index == 0) cw += n.Level * AdvTree.Indent + tree.ExpandWidth;
                     w = Math.Max(w, cw);
                 }
             Width.Absolute = Math.Max(MinimumWidth, w);
@@ -393,12 +381,7 @@ namespace DevComponents.AdvTree
     /// <summary>The lines drawn between nodes.</summary>
     public class NodeConnector : Component
     {
-        public NodeConnector() { }
-        public NodeConnector(int lineWidth, eNodeConnectorType type) { LineWidth = lineWidth; ConnectorType = type; }
         public Color LineColor { get; set; } = SystemColors.ControlText;
-        public int LineWidth { get; set; } = 1;
-        public eNodeConnectorType ConnectorType { get; set; } = eNodeConnectorType.Line;
-        public System.Drawing.Drawing2D.DashStyle DashStyle { get; set; } = System.Drawing.Drawing2D.DashStyle.Dot;
     }
 
     /// <summary>Nodes under a node or at the root of a tree.</summary>

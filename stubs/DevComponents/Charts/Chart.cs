@@ -85,7 +85,6 @@ namespace DevComponents.DotNetBar.Charts
         public ChartLegendItemVisualStyles ChartLegendItemVisualStyles { get; set; } = new ChartLegendItemVisualStyles();
         public object EmptyValues { get; set; }
         public bool ShowEmptyPoints { get; set; }
-        public Color DefaultPaletteColor { get; set; } = Color.Empty;
         public ChartSeriesVisualStyle ChartSeriesVisualStyle { get; set; } = new ChartSeriesVisualStyle();
         public DataLabelVisualStyle DataLabelVisualStyle { get; set; } = new DataLabelVisualStyle();
         internal ChartXy Chart { get; set; }

@@ -128,7 +128,6 @@ namespace DevComponents.DotNetBar.Charts
             var style = s.ChartSeriesVisualStyle;
             if (!style.LineStyle.LineColor.IsEmpty) return style.LineStyle.LineColor;
             if (!style.BarVisualStyle.Background.IsEmpty) return style.BarVisualStyle.Background.Color1;
-            if (!s.DefaultPaletteColor.IsEmpty) return s.DefaultPaletteColor;
             var palette = chart.PaletteGroup == PaletteGroup.Custom && chart.CustomPalette?.Length > 0 ? chart.CustomPalette : Palette;
             return palette[Math.Max(0, chart.ChartSeries.IndexOf(s)) % palette.Length];
         }

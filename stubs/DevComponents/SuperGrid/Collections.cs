@@ -92,9 +92,6 @@ namespace DevComponents.DotNetBar.SuperGrid
         public int GetDisplayIndex(GridColumn column) => IndexOf(column);
         public int GetDisplayIndex(int index) => index;
 
-        public GridColumn FirstVisibleColumn => this.FirstOrDefault(c => c.Visible);
-        public GridColumn LastVisibleColumn => this.LastOrDefault(c => c.Visible);
-
         protected override void Changed()
         {
             // Cells of bound rows follow the columns; they are made again for the new set.

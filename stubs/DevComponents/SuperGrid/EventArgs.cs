@@ -128,12 +128,6 @@ namespace DevComponents.DotNetBar.SuperGrid
         public GridContainer Item { get; }
     }
 
-    public class GridBeforeCheckEventArgs : GridAfterCheckEventArgs
-    {
-        public GridBeforeCheckEventArgs(GridPanel gridPanel, GridContainer item) : base(gridPanel, item) { }
-        public bool Cancel { get; set; }
-    }
-
     public class GridScrollEventArgs : GridEventArgs
     {
         public GridScrollEventArgs(GridPanel gridPanel, ScrollEventArgs e) : base(gridPanel) { ScrollEventArgs = e; }

@@ -104,11 +104,8 @@ namespace DevComponents.DotNetBar.SuperGrid
             set
             {
                 if (_checked == value) return;
-                var grid = SuperGrid;
-                var panel = GridPanel ?? this as GridPanel;
-                if (grid != null && grid.DoBeforeCheck(panel, this)) return;
                 _checked = value;
-                grid?.DoAfterCheck(panel, this);
+                SuperGrid?.DoAfterCheck(GridPanel ?? this as GridPanel, this);
                 InvalidateRender();
             }
         }
@@ -358,7 +355,6 @@ namespace DevComponents.DotNetBar.SuperGrid
         }
 
         public void ClearSelectedRows() => ClearSelected(e => e is GridContainer);
-        public void ClearSelectedColumns() => ClearSelected(e => e is GridColumn);
         public void ClearSelectedCells() => ClearSelected(e => e is GridCell);
         public void ClearAll() => ClearSelected(e => true);
 
@@ -389,7 +385,7 @@ namespace DevComponents.DotNetBar.SuperGrid
             return c;
         }
 
-        public SelectedElementCollection GetSelectedColumns()
+        internal SelectedElementCollection GetSelectedColumns()
         {
             var c = new SelectedElementCollection();
             c.AddRange(Columns.Where(col => _selected.Contains(col)));
@@ -428,7 +424,6 @@ namespace DevComponents.DotNetBar.SuperGrid
         {
             _activeRow = row as GridRow;
             if (_activeCell != null && _activeCell.GridRow != _activeRow) _activeCell = null;
-            SuperGrid?.DoActiveRowChanged(this);
             InvalidateRender();
             return true;
         }
@@ -935,12 +930,9 @@ namespace DevComponents.DotNetBar.SuperGrid
         public CellVisualStyles CellStyles { get; set; } = new CellVisualStyles();
         public ColumnHeaderVisualStyles HeaderStyles { get; set; } = new ColumnHeaderVisualStyles();
         public object EditorParams { get; set; }
-        public object RenderParams { get; set; }
-        public Type RenderType { get; set; }
 
         public GridColumnCollection Columns => GridPanel?.Columns;
         public int ColumnIndex => Parent is GridPanel p ? p.Columns.IndexOf(this) : -1;
-        public int DisplayIndex => ColumnIndex;
         public bool IsSelected { get => GridPanel?.IsItemSelected(this) ?? false; set => GridPanel?.SetSelected(this, value); }
 
         /// <summary>The type of the cells' edit control (a Control implementing IGridCellEditControl).</summary>
@@ -954,7 +946,7 @@ namespace DevComponents.DotNetBar.SuperGrid
         public IGridCellEditControl EditControl => _editControl ?? (_editControl = MakeEditor(EditorType, EditorParams));
 
         /// <summary>A second instance that paints the cells while the first edits.</summary>
-        public IGridCellEditControl RenderControl => _renderControl ?? (_renderControl = MakeEditor(EditorType, EditorParams));
+        internal IGridCellEditControl RenderControl => _renderControl ?? (_renderControl = MakeEditor(EditorType, EditorParams));
 
         internal static IGridCellEditControl MakeEditor(Type type, object parameters)
         {
@@ -971,7 +963,7 @@ namespace DevComponents.DotNetBar.SuperGrid
         internal GridGroup(GridColumn column, object groupValue) { Column = column; GroupValue = groupValue; }
         internal List<GridRow> Pending { get; } = new List<GridRow>();
         public GridColumn Column { get; }
-        public object GroupValue { get; }
+        internal object GroupValue { get; }
         public string Text => (Column?.HeaderText ?? "") + ": " + Convert.ToString(GroupValue);
     }
 
@@ -999,9 +991,7 @@ namespace DevComponents.DotNetBar.SuperGrid
     public class GridColumnHeader : GridElement
     {
         public int RowHeight { get; set; }
-        public Image SortImage { get; set; }
         public RowHeaderVisibility RowHeaderVisibility { get; set; } = RowHeaderVisibility.PanelControlled;
-        public bool AutoApplyGroupColors { get; set; }
         public GroupHeaderCollection GroupHeaders { get; } = new GroupHeaderCollection();
         public ColumnHeaderRowVisualStyles ColumnHeaderStyles { get; set; } = new ColumnHeaderRowVisualStyles();
     }

@@ -72,7 +72,6 @@ namespace DevComponents.DotNetBar.SuperGrid
 
         public SelectedElementCollection GetSelectedElements() => PrimaryGrid.GetSelectedElements();
         public SelectedElementCollection GetSelectedRows() => PrimaryGrid.GetSelectedRows();
-        public SelectedElementCollection GetSelectedColumns() => PrimaryGrid.GetSelectedColumns();
         public SelectedElementCollection GetSelectedCells() => PrimaryGrid.GetSelectedCells();
         public GridCell GetCell(int rowIndex, int columnIndex) => PrimaryGrid.GetCell(rowIndex, columnIndex);
 
@@ -89,7 +88,6 @@ namespace DevComponents.DotNetBar.SuperGrid
         // ---------------- events ----------------
 
         public event EventHandler<GridEventArgs> SelectionChanged;
-        public event EventHandler<GridEventArgs> ActiveRowChanged;
         public event EventHandler<GridCellValueChangedEventArgs> CellValueChanged;
         public event EventHandler<GridEditEventArgs> BeginEdit;
         public event EventHandler<GridEditEventArgs> EndEdit;
@@ -101,7 +99,6 @@ namespace DevComponents.DotNetBar.SuperGrid
         public event EventHandler<GridRowHeaderClickEventArgs> RowHeaderClick;
         public event EventHandler<GridRowDoubleClickEventArgs> RowDoubleClick;
         public event EventHandler<GridRowDeletedEventArgs> RowDeleted;
-        public event EventHandler<GridBeforeCheckEventArgs> BeforeCheck;
         public event EventHandler<GridAfterCheckEventArgs> AfterCheck;
         public event EventHandler<GridScrollEventArgs> Scroll;
         public event EventHandler<GridDataBindingCompleteEventArgs> DataBindingComplete;
@@ -133,7 +130,6 @@ namespace DevComponents.DotNetBar.SuperGrid
         }
 
         internal void DoSelectionChanged(GridPanel panel) => SelectionChanged?.Invoke(this, new GridEventArgs(panel));
-        internal void DoActiveRowChanged(GridPanel panel) => ActiveRowChanged?.Invoke(this, new GridEventArgs(panel));
         internal void DoDataBindingComplete(GridPanel panel) => DataBindingComplete?.Invoke(this, new GridDataBindingCompleteEventArgs(panel));
 
         internal void DoCellValueChanged(GridCell cell, object oldValue, object newValue)
@@ -154,13 +150,6 @@ namespace DevComponents.DotNetBar.SuperGrid
             var e = new GridDataErrorEventArgs(panel, cell, ex, value);
             DataError(this, e);
             return !e.ThrowException;
-        }
-
-        internal bool DoBeforeCheck(GridPanel panel, GridContainer item)
-        {
-            var e = new GridBeforeCheckEventArgs(panel, item);
-            BeforeCheck?.Invoke(this, e);
-            return e.Cancel;
         }
 
         internal void DoAfterCheck(GridPanel panel, GridContainer item) => AfterCheck?.Invoke(this, new GridAfterCheckEventArgs(panel, item));
