@@ -157,8 +157,18 @@ namespace DevComponents.DotNetBar
             Controls.Add(pageArea);
             Controls.Add(footer);
             WizardPages = new WizardPageCollection(this);
-            back.Click += (s, e) => Navigate(-1, eWizardPageChangeSource.BackButton);
-            next.Click += (s, e) => Navigate(1, eWizardPageChangeSource.NextButton);
+            back.Click += (s, e) =>
+            {
+                var c = new CancelEventArgs();
+                BackButtonClick?.Invoke(this, c);
+                if (!c.Cancel) Navigate(-1, eWizardPageChangeSource.BackButton);
+            };
+            next.Click += (s, e) =>
+            {
+                var c = new CancelEventArgs();
+                NextButtonClick?.Invoke(this, c);
+                if (!c.Cancel) Navigate(1, eWizardPageChangeSource.NextButton);
+            };
             finish.Click += (s, e) => FinishButtonClick?.Invoke(this, new CancelEventArgs());
             cancel.Click += (s, e) => CancelButtonClick?.Invoke(this, new CancelEventArgs());
             help.Click += (s, e) => HelpButtonClick?.Invoke(this, new CancelEventArgs());
@@ -193,6 +203,8 @@ namespace DevComponents.DotNetBar
 
         public event WizardCancelPageChangeEventHandler WizardPageChanging;
         public event WizardPageChangeEventHandler WizardPageChanged;
+        public event CancelEventHandler BackButtonClick;
+        public event CancelEventHandler NextButtonClick;
         public event CancelEventHandler FinishButtonClick;
         public event CancelEventHandler CancelButtonClick;
         public event CancelEventHandler HelpButtonClick;
@@ -658,6 +670,8 @@ namespace DevComponents.DotNetBar
         }
 
         public static int Show(Control parent, string message, Icon icon) => Show(parent, message, icon?.ToBitmap());
+
+        public static void Close(Control parent, int id) { Close(id); }
 
         public static void Close(int id)
         {

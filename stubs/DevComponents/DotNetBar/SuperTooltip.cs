@@ -18,6 +18,11 @@ namespace DevComponents.DotNetBar
             HeaderText = headerText; FooterText = footerText; BodyText = bodyText;
             BodyImage = bodyImage; FooterImage = footerImage; Color = color;
         }
+        public SuperTooltipInfo(string headerText, string footerText, string bodyText, Image bodyImage, Image footerImage, eTooltipColor color,
+            bool headerVisible, bool footerVisible, Size customSize) : this(headerText, footerText, bodyText, bodyImage, footerImage, color)
+        {
+            HeaderVisible = headerVisible; FooterVisible = footerVisible; CustomSize = customSize;
+        }
         public string HeaderText { get; set; }
         public string FooterText { get; set; }
         public string BodyText { get; set; }
@@ -25,12 +30,15 @@ namespace DevComponents.DotNetBar
         public Image FooterImage { get; set; }
         public eTooltipColor Color { get; set; }
         public Size CustomSize { get; set; }
+        public bool HeaderVisible { get; set; } = true;
+        public bool FooterVisible { get; set; } = true;
 
         /// <summary>The text shown: header, body and footer, each on its own line.</summary>
         public override string ToString()
         {
             var parts = new List<string>();
-            foreach (var s in new[] { HeaderText, BodyText, FooterText }) if (!string.IsNullOrEmpty(s)) parts.Add(s);
+            foreach (var s in new[] { HeaderVisible ? HeaderText : null, BodyText, FooterVisible ? FooterText : null })
+                if (!string.IsNullOrEmpty(s)) parts.Add(s);
             return string.Join(Environment.NewLine, parts);
         }
     }
