@@ -45,6 +45,17 @@ Public Class Matrix4
         End Get
     End Property
 
+    Public ReadOnly Property IsIdentity As Boolean
+        Get
+            For i = 0 To 3
+                For j = 0 To 3
+                    If _rows(i, j) <> If(i = j, 1.0, 0.0) Then Return False
+                Next
+            Next
+            Return True
+        End Get
+    End Property
+
     Public Shared Operator *(a As Matrix4, b As Matrix4) As Matrix4
         Dim r(3, 3) As Double
         For i = 0 To 3

@@ -85,6 +85,8 @@ Namespace Common.Math
         Function Format(angle As Double, isDumpConvention As Boolean, rounding As Rounding, showDegreeSymbol As Boolean) As String
         ''' <summary>The angle (radians) that text stands for, or NaN when it stands for none.</summary>
         Function Parse(text As String, isDumpConvention As Boolean) As Double
+        ''' <summary>As Format, with at most digits decimals and without the degree symbol.</summary>
+        Function FormatDecimal(angle As Double, isDumpConvention As Boolean, digits As Integer, showTrailingZeros As Boolean) As String
     End Interface
 
 End Namespace

@@ -107,21 +107,27 @@ Namespace Common.Math.Geometry
         End Function
 
         ''' <summary>World to local, the plane as local XZ (x = u, y = normal, z = v).</summary>
-        Public Function getXZTransform() As Double(,)
+        Public Overrides Function getXZTransform() As Double(,)
             Return Frame(_u, _normal, _v)
         End Function
 
-        Public Function getInverseXZTransform() As Double(,)
+        Public Overrides Function getInverseXZTransform() As Double(,)
             Return InverseFrame(_u, _normal, _v)
         End Function
 
         ''' <summary>World to local, the plane as local XY (x = u, y = v, z = normal).</summary>
-        Public Function getXYTransform() As Double(,)
+        Public Overrides Function getXYTransform() As Double(,)
             Return Frame(_u, _v, _normal)
         End Function
 
         Public Function getInverseXYTransform() As Double(,)
             Return InverseFrame(_u, _v, _normal)
+        End Function
+
+        ''' <summary>The plane coordinates (along uVector, along vVector) of p's foot on the plane.</summary>
+        Public Function World3d_To_Local2d(p As Point3) As PointF
+            Dim d = p - _origin
+            Return New PointF(CSng(d.dotProduct(_u)), CSng(d.dotProduct(_v)))
         End Function
 
         ''' <summary>The world point of plane coordinates (u, v).</summary>

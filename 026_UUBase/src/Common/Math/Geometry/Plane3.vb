@@ -49,6 +49,19 @@ Namespace Common.Math.Geometry
             End Get
         End Property
 
+        ''' <summary>World to the XZ frame of the plane (see CoordinatePlane3), its origin at arbitraryPoint.</summary>
+        Public Overridable Function getXZTransform() As Double(,)
+            Return New CoordinatePlane3(Me).getXZTransform()
+        End Function
+
+        Public Overridable Function getInverseXZTransform() As Double(,)
+            Return New CoordinatePlane3(Me).getInverseXZTransform()
+        End Function
+
+        Public Overridable Function getXYTransform() As Double(,)
+            Return New CoordinatePlane3(Me).getXYTransform()
+        End Function
+
         Public Function GetNormal() As Vector3
             Return normal
         End Function

@@ -73,6 +73,16 @@ Namespace Common.Math.Geometry
             Return toDoubles()
         End Function
 
+        ''' <summary>The dot product of the point's position vector with v.</summary>
+        Public Function dotProduct(v As Vector3) As Double
+            Return X * v.X + Y * v.Y + Z * v.Z
+        End Function
+
+        ''' <summary>The azimuth of the point's position vector, clockwise from north.</summary>
+        Public Function azimuth() As Double
+            Return ToVector().azimuth()
+        End Function
+
         Public Function ToVector() As Vector3
             Return New Vector3(X, Y, Z)
         End Function

@@ -168,6 +168,11 @@ Namespace Common.Math.Geometry
             Throw New ArgumentException("Unknown direction: " & direction.ToString())
         End Function
 
+        ''' <summary>Whether all three components are finite numbers and the vector is not zero.</summary>
+        Public Function isValid() As Boolean
+            Return Not (Double.IsNaN(X) OrElse Double.IsNaN(Y) OrElse Double.IsNaN(Z) OrElse Double.IsInfinity(X) OrElse Double.IsInfinity(Y) OrElse Double.IsInfinity(Z)) AndAlso magnitude() > 0
+        End Function
+
         Public Function toDoubles() As Double()
             Return {X, Y, Z}
         End Function

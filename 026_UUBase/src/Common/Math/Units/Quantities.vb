@@ -1213,8 +1213,10 @@ Namespace Common.Math.Units
             MetersPerKilogramRooted = 0
             Metric = MetersPerKilogramRooted
             mPerCubicRootKg = MetersPerKilogramRooted
+            meter_per_kg_cubed_root = MetersPerKilogramRooted
             FeetPerLbRooted = 1
             Imperial = FeetPerLbRooted
+            foot_per_kg_cubed_root = FeetPerLbRooted
             mmPerCubicRootKg = 2
         End Enum
 
@@ -1262,8 +1264,10 @@ Namespace Common.Math.Units
         Public Enum Unit
             mPerCubicRootJ = 0
             Metric = mPerCubicRootJ
+            meter_per_kj_cubed_root = mPerCubicRootJ
             FeetPerFtLbfRooted = 1
             Imperial = FeetPerFtLbfRooted
+            foot_per_kj_cubed_root_over_5 = FeetPerFtLbfRooted
             mmPerCubicRootJ = 2
         End Enum
 
