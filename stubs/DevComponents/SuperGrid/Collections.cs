@@ -113,7 +113,10 @@ namespace DevComponents.DotNetBar.SuperGrid
         protected override void ClearItems() { base.ClearItems(); _panel.ApplyGrouping(); }
     }
 
-    public class GroupHeaderCollection : Collection<ColumnGroupHeader> { }
+    public class GroupHeaderCollection : Collection<ColumnGroupHeader>
+    {
+        public void AddRange(ColumnGroupHeader[] headers) { foreach (var h in headers) Add(h); }
+    }
 
     /// <summary>Rows, columns or cells that are selected.</summary>
     public class SelectedElementCollection : List<GridElement>

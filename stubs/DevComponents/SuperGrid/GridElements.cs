@@ -974,6 +974,9 @@ namespace DevComponents.DotNetBar.SuperGrid
         public GridTextRow(string text) { Text = text; }
         public string Text { get; set; }
         public int RowHeight { get; set; }
+
+        /// <summary>Whether the text's markup (&lt;b&gt;, &lt;a href&gt;, ...) is read; otherwise it shows as written.</summary>
+        public bool EnableMarkup { get; set; }
         public bool AllowSelection { get; set; }
         public TextRowVisualStyles RowStyles { get; set; } = new TextRowVisualStyles();
         public override bool Visible { get; set; } = true;
@@ -991,6 +994,9 @@ namespace DevComponents.DotNetBar.SuperGrid
     public class GridColumnHeader : GridElement
     {
         public int RowHeight { get; set; }
+        public Image FilterImage { get; set; }
+        public Alignment FilterImageAlignment { get; set; }
+        public ImageVisibility FilterImageVisibility { get; set; }
         public RowHeaderVisibility RowHeaderVisibility { get; set; } = RowHeaderVisibility.PanelControlled;
         public GroupHeaderCollection GroupHeaders { get; } = new GroupHeaderCollection();
         public ColumnHeaderRowVisualStyles ColumnHeaderStyles { get; set; } = new ColumnHeaderRowVisualStyles();
@@ -1010,6 +1016,10 @@ namespace DevComponents.DotNetBar.SuperGrid
     public class GridGroupByRow : GridTextRow
     {
         public GridGroupByRow() { Visible = false; }
+        public bool AllowUserSort { get; set; } = true;
+        public int CornerRadius { get; set; }
+        public ImageVisibility FilterImageVisibility { get; set; }
+        public RowHeaderVisibility RowHeaderVisibility { get; set; }
         public GroupBoxLayout GroupBoxLayout { get; set; }
         public string WatermarkText { get; set; }
     }

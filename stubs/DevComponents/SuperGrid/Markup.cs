@@ -1,6 +1,6 @@
 // Stand-in for the DevComponents library, written from its callers: the text-markup of the SuperGrid text
-// rows (<b>, <font ...>, <div ...>, <br/>, <a href="...">): drawn as plain text, with links underlined and
-// clickable.
+// rows (<b>, <font ...>, <div ...>, <br/>, <a href="...">), where the row enables it: drawn as plain text,
+// with links underlined and clickable.
 using System;
 using System.Collections.Generic;
 using System.Drawing;
@@ -22,9 +22,14 @@ namespace DevComponents.DotNetBar.SuperGrid
         }
 
         /// <summary>Draws the text line by line; returns the rectangles of the links with their href.</summary>
-        internal static List<Tuple<Rectangle, string>> Draw(Graphics g, string markup, Font font, Rectangle bounds, Color color, int lineHeight)
+        internal static List<Tuple<Rectangle, string>> Draw(Graphics g, string markup, bool enableMarkup, Font font, Rectangle bounds, Color color, int lineHeight)
         {
             var links = new List<Tuple<Rectangle, string>>();
+            if (!enableMarkup)
+            {
+                TextRenderer.DrawText(g, markup, font, bounds, color, TextFormatFlags.Left);
+                return links;
+            }
             var s = Regex.Replace(markup ?? "", @"<br\s*/?>", "\n", RegexOptions.IgnoreCase).Replace("\r\n", "\n").Trim('\n');
             int y = bounds.Y;
             using (var linkFont = new Font(font, FontStyle.Underline))

@@ -23,7 +23,7 @@ namespace DevComponents.DotNetBar.SuperGrid
         private int _rowsTop, _contentHeight, _contentWidth, _insertRowTop = -1, _groupByTop = -1;
         private GridColumn _pressedColumn;
         private readonly List<Tuple<Rectangle, GridColumn>> _groupBoxes = new List<Tuple<Rectangle, GridColumn>>();
-        private System.Collections.Generic.List<Tuple<Rectangle, string>> _titleLinks = new System.Collections.Generic.List<Tuple<Rectangle, string>>();
+        private readonly List<Tuple<Rectangle, string, GridTextRow>> _textRowLinks = new List<Tuple<Rectangle, string, GridTextRow>>();
 
         public SuperGridControl()
         {
@@ -37,6 +37,12 @@ namespace DevComponents.DotNetBar.SuperGrid
         }
 
         public GridPanel PrimaryGrid { get; }
+
+        /// <summary>The default styles of the grid (those of its primary panel).</summary>
+        public DefaultVisualStyles DefaultVisualStyles { get => PrimaryGrid.DefaultVisualStyles; set => PrimaryGrid.DefaultVisualStyles = value; }
+
+        public VScrollBar VScrollBar => _vScroll;
+        public HScrollBar HScrollBar => _hScroll;
 
         public string LicenseKey { get; set; }
         public TabSelection TabSelection { get; set; }
@@ -170,12 +176,10 @@ namespace DevComponents.DotNetBar.SuperGrid
             var panel = PrimaryGrid;
             var rows = panel.Rows;
             int y = 0;
-            if (!string.IsNullOrEmpty(panel.Title.Text) && panel.Title.Visible)
-            {
-                int lines = Markup.Plain(panel.Title.Text).Split('\n').Length;
-                panel.Title.Bounds = new Rectangle(0, 0, ClientSize.Width, lines * TextRowHeight);
-                y += panel.Title.Bounds.Height;
-            }
+            y = PlaceTextRow(panel.Title, y);
+            y = PlaceTextRow(panel.Header, y);
+            int footerHeight = TextRowHeight * Lines(panel.Footer);
+            panel.Footer.Bounds = new Rectangle(0, ClientSize.Height - footerHeight - (_hScroll.Visible ? _hScroll.Height : 0), ClientSize.Width, footerHeight);
             _groupByTop = panel.GroupByRow.Visible ? y : -1;
             if (_groupByTop >= 0) y += TextRowHeight;
             int headerTop = y;
@@ -218,9 +222,26 @@ namespace DevComponents.DotNetBar.SuperGrid
             _contentHeight = y;
             UpdateCellDisplayRanges?.Invoke(this, new GridUpdateCellDisplayRangesEventArgs(panel));
 
-            int viewHeight = ClientSize.Height - (_hScroll.Visible ? _hScroll.Height : 0);
+            int viewHeight = ClientSize.Height - (_hScroll.Visible ? _hScroll.Height : 0) - footerHeight;
             UpdateScrollBar(_vScroll, VScrollBarVisible ? _contentHeight : 0, viewHeight);
             UpdateScrollBar(_hScroll, HScrollBarVisible ? _contentWidth : 0, ClientSize.Width - (_vScroll.Visible ? _vScroll.Width : 0));
+        }
+
+        private static int Lines(GridTextRow row) => string.IsNullOrEmpty(row.Text) || !row.Visible ? 0
+            : (row.EnableMarkup ? Markup.Plain(row.Text) : row.Text).Replace("\r\n", "\n").Split('\n').Length;
+
+        private int PlaceTextRow(GridTextRow row, int y)
+        {
+            row.Bounds = new Rectangle(0, y, ClientSize.Width, Lines(row) * TextRowHeight);
+            return y + row.Bounds.Height;
+        }
+
+        private void PaintTextRow(Graphics g, GridTextRow row, TextRowVisualStyle style)
+        {
+            if (row.Bounds.Height == 0) return;
+            PaintBox(g, row.Bounds, style.Background, SystemColors.Control);
+            var links = Markup.Draw(g, row.Text, row.EnableMarkup, style.Font ?? Font, row.Bounds, style.TextColor.IsEmpty ? ForeColor : style.TextColor, TextRowHeight);
+            _textRowLinks.AddRange(links.Select(l => Tuple.Create(l.Item1, l.Item2, row)));
         }
 
         private static void UpdateScrollBar(ScrollBar bar, int content, int view)
@@ -267,7 +288,7 @@ namespace DevComponents.DotNetBar.SuperGrid
             var panel = PrimaryGrid;
             int hOff = HScrollOffset, vOff = VScrollOffset;
 
-            g.SetClip(new Rectangle(0, _rowsTop, ClientSize.Width, ClientSize.Height - _rowsTop));
+            g.SetClip(Rectangle.FromLTRB(0, _rowsTop, ClientSize.Width, panel.Footer.Bounds.Height > 0 ? panel.Footer.Bounds.Top : ClientSize.Height));
             g.TranslateTransform(-hOff, -vOff);
             bool alternate = false;
             foreach (var item in DisplayItems(panel.Rows))
@@ -308,12 +329,10 @@ namespace DevComponents.DotNetBar.SuperGrid
             if (panel.Rows.Count == 0 && !string.IsNullOrEmpty(panel.NoRowsText))
                 TextRenderer.DrawText(g, panel.NoRowsText, Font, new Rectangle(0, _rowsTop, ClientSize.Width, TextRowHeight), SystemColors.GrayText);
 
-            if (!string.IsNullOrEmpty(panel.Title.Text) && panel.Title.Visible)
-            {
-                var style = panel.DefaultVisualStyles.TitleStyles.Default;
-                PaintBox(g, panel.Title.Bounds, style.Background, SystemColors.Control);
-                _titleLinks = Markup.Draw(g, panel.Title.Text, style.Font ?? Font, panel.Title.Bounds, style.TextColor.IsEmpty ? ForeColor : style.TextColor, TextRowHeight);
-            }
+            _textRowLinks.Clear();
+            PaintTextRow(g, panel.Title, panel.DefaultVisualStyles.TitleStyles.Default);
+            PaintTextRow(g, panel.Header, panel.DefaultVisualStyles.HeaderStyles.Default);
+            PaintTextRow(g, panel.Footer, panel.DefaultVisualStyles.FooterStyles.Default);
             if (_groupByTop >= 0) PaintGroupByRow(g, panel);
             if (panel.ShowColumnHeader)
             {
@@ -448,10 +467,10 @@ namespace DevComponents.DotNetBar.SuperGrid
             Focus();
             if (_editor != null) CommitEdit();
             var panel = PrimaryGrid;
-            var link = _titleLinks.FirstOrDefault(l => l.Item1.Contains(e.Location));
+            var link = _textRowLinks.FirstOrDefault(l => l.Item1.Contains(e.Location));
             if (link != null)
             {
-                TextRowMarkupLinkClick?.Invoke(this, new GridTextRowMarkupLinkClickEventArgs(panel, panel.Title, link.Item2, link.Item2));
+                TextRowMarkupLinkClick?.Invoke(this, new GridTextRowMarkupLinkClickEventArgs(panel, link.Item3, link.Item2, link.Item2));
                 return;
             }
             _pressedColumn = null;
