@@ -8,6 +8,16 @@ namespace calmeZo.UI.Controls.Dialogs
     /// </summary>
     public class CustomActionResult
     {
+        public CustomActionResult()
+        {
+        }
+
+        public CustomActionResult(bool closeDialog, ButtonPressed result = ButtonPressed.None)
+        {
+            _closeDialog = closeDialog;
+            _result = result;
+        }
+
         private bool _closeDialog;
 
         public bool CloseDialog

@@ -44,6 +44,7 @@ namespace calmeZo.UI.Controls.Forms
             bool alwaysOnTop = false)
         {
             InitializeComponent();
+            this.FormClosing += FormClosingEventHandler;
             this.TopMost = alwaysOnTop;
             this.Text = dialogTitle;
             this.messageLabel.Text = dialogMessage;
@@ -57,9 +58,8 @@ namespace calmeZo.UI.Controls.Forms
         }
 
         /// <summary>
-        /// Only acts when the handler is attached to FormClosing outside this class. A close
-        /// started by a custom button skips the close action because the flag is set just before
-        /// Close().
+        /// Attached to FormClosing by the constructor. A close started by a custom button skips
+        /// the close action because the flag is set just before Close().
         /// </summary>
         public void FormClosingEventHandler(object sender, FormClosingEventArgs e)
         {

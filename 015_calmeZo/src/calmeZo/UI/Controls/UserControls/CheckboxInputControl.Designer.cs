@@ -11,7 +11,7 @@ using DevExpress.XtraLayout;
 
 namespace calmeZo.UI.Controls.UserControls {
 	[global::System.ComponentModel.LicenseProviderAttribute(typeof(global::Licensing2.LicenseGuard))]
-	public class CheckboxInputControl : XtraUserControl {
+	public partial class CheckboxInputControl : XtraUserControl {
 		protected override void Dispose(bool disposing) {
 			if(disposing && (components != null)) {
 				components.Dispose();
