@@ -177,6 +177,13 @@ namespace DevComponents.DotNetBar
         }
         public event ExpandChangeEventHandler ExpandedChanging;
         public event ExpandChangeEventHandler ExpandedChanged;
+
+        protected override void OnControlAdded(ControlEventArgs e)
+        {
+            base.OnControlAdded(e);
+            // the title docks first, so that it keeps the top edge above the controls added after it
+            if (e.Control != title) title.SendToBack();
+        }
     }
 
     public delegate void ExpandChangeEventHandler(object sender, ExpandedChangeEventArgs e);

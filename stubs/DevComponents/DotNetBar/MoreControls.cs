@@ -247,6 +247,7 @@ namespace DevComponents.DotNetBar
             pageArea.Controls.Add(page);
             page.Visible = false;
             if (selected == null) Select(page, eWizardPageChangeSource.Code);
+            UpdateButtons();
         }
 
         /// <summary>Shows the buttons as the selected page sets them.</summary>

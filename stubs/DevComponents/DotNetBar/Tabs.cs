@@ -54,6 +54,7 @@ namespace DevComponents.DotNetBar
     {
         internal readonly ToolStrip Strip = new ToolStrip { GripStyle = ToolStripGripStyle.Hidden, Dock = DockStyle.Top };
         private BaseItem selected;
+        private int pendingIndex = -1;
 
         public TabHostControl()
         {
@@ -115,13 +116,19 @@ namespace DevComponents.DotNetBar
         public int SelectedTabIndex
         {
             get => selected == null ? -1 : Tabs.IndexOf(selected);
-            set => SelectedTab = value >= 0 && value < Tabs.Count ? Tabs[value] : null;
+            set
+            {
+                // an index set before the tabs are added selects its tab once they are
+                pendingIndex = value >= Tabs.Count ? value : -1;
+                SelectedTab = value >= 0 && value < Tabs.Count ? Tabs[value] : null;
+            }
         }
 
         protected virtual void OnSelectedTabChanged(SelectedTabChangedEventArgs e) { SelectedTabChanged?.Invoke(this, e); }
 
         void IItemOwner.ItemsChanged()
         {
+            if (pendingIndex >= 0 && pendingIndex < Tabs.Count) { selected = Tabs[pendingIndex]; pendingIndex = -1; }
             if (selected == null || !Tabs.Contains(selected))
             {
                 selected = null;
