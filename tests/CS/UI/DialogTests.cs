@@ -4,6 +4,7 @@ using System.Linq;
 using System.Windows.Forms;
 using calmeZo.UI.Controls.Dialogs;
 using calmeZo.UI.Controls.Modules;
+using calmeZo.UI.Controls.ProgressBars;
 using Xunit;
 
 namespace Tests.UI
@@ -128,6 +129,24 @@ namespace Tests.UI
 
             Assert.False(okWasEnabled);
             Assert.Equal(new[] { (file, false) }, calls);
+        }
+
+        [Fact]
+        public void ProgressBarShowsAnIconOnlyOnceFinished()
+        {
+            using (var form = new Form())
+            using (var bar = new CircularProgressBarWithCheckMarks())
+            {
+                form.Controls.Add(bar);
+                form.Show();
+                var icon = (PictureBox)bar.Controls[0];
+                bar.Status = CircularProgressBarStatus.Fail;
+                bool failShown = icon.Visible && icon.Image != null;
+                bar.Status = CircularProgressBarStatus.InProgress;
+
+                Assert.True(failShown);
+                Assert.False(icon.Visible);
+            }
         }
     }
 }

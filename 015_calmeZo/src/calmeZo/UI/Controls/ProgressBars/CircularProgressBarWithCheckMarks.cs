@@ -29,6 +29,22 @@ namespace calmeZo.UI.Controls.ProgressBars
             global::System.ComponentModel.LicenseManager.Validate(typeof(CircularProgressBarWithCheckMarks));
         }
 
+        /// <summary>
+        /// The icon of a finished state shows in a picture box over the ring, centred in it.
+        /// </summary>
+        public CircularProgressBarWithCheckMarks()
+        {
+            _pictureBox = new PictureBox
+            {
+                Dock = DockStyle.Fill,
+                SizeMode = PictureBoxSizeMode.CenterImage,
+                BackColor = Color.Transparent,
+                Visible = false
+            };
+            Controls.Add(_pictureBox);
+            ImageSize = ImageSize.Px20;
+        }
+
         public CircularProgressBarStatus Status
         {
             get => _status;
@@ -84,11 +100,11 @@ namespace calmeZo.UI.Controls.ProgressBars
 
         private void Update()
         {
-            // Default hides the picture box but leaves its last image assigned. A later Success or
+            // InProgress hides the picture box but leaves its last image assigned. A later Success or
             // Fail replaces that image.
-            _pictureBox.Visible = Status != CircularProgressBarStatus.Default;
+            _pictureBox.Visible = Status != CircularProgressBarStatus.InProgress;
 
-            if (Status == CircularProgressBarStatus.Default)
+            if (Status == CircularProgressBarStatus.InProgress)
                 return;
 
             // A Status other than Success or Fail, or an unlisted ImageSize, shows the box with
