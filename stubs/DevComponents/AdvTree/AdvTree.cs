@@ -154,6 +154,7 @@ namespace DevComponents.AdvTree
                     for (int i = 1; i < Math.Max(1, members.Length); i++) node.Cells.Add(new Cell());
                     FillNode(node, item, members);
                     Nodes.Add(node);
+                    DataNodeCreated?.Invoke(this, new DotNetBar.Controls.DataNodeEventArgs(node, item));
                 }
             }
             finally { EndUpdate(); }
@@ -192,6 +193,9 @@ namespace DevComponents.AdvTree
         // ---------------- events ----------------
 
         public event EventHandler SelectionChanged;
+
+        /// <summary>Raised for each node made from an item of the DataSource.</summary>
+        public event DotNetBar.Controls.DataNodeEventHandler DataNodeCreated;
         public event EventHandler SelectedIndexChanged;
         private Node _lastSelected;
         public event AdvTreeNodeCancelEventHandler BeforeNodeSelect;

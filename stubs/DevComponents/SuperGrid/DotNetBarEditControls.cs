@@ -1,6 +1,6 @@
 // Stand-in for the DevComponents library, written from its callers: the SuperGrid cell edit controls built
-// on the DotNetBar controls (text box, double input, combo box, button, check box, switch, colour picker) and
-// the date pickers. Each takes the cell's value in InitializeContext, marks itself changed when the user
+// on the DotNetBar controls (text box, double input, combo box, combo tree, button, check box, switch, colour
+// picker, gauge) and the date pickers. Each takes the cell's value in InitializeContext, marks itself changed when the user
 // changes it, and paints the cell's text as a render control.
 using System;
 using System.Drawing;
@@ -134,6 +134,94 @@ namespace DevComponents.DotNetBar.SuperGrid
         public virtual object EditorValue { get => Text; set => Text = Convert.ToString(value); }
         public virtual Type EditorValueType => typeof(string);
 
+        #region common members
+        public GridCell EditorCell { get; set; }
+        public Bitmap EditorCellBitmap { get; set; }
+        public EditorPanel EditorPanel { get; set; }
+        public bool SuspendUpdate { get; set; }
+        public virtual bool EditorValueChanged { get; set; }
+        public virtual CellEditMode CellEditMode => CellEditMode.InPlace;
+        public virtual bool CanInterrupt => true;
+        public virtual StretchBehavior StretchBehavior => StretchBehavior.Both;
+        public virtual ValueChangeBehavior ValueChangeBehavior => ValueChangeBehavior.InvalidateRender;
+        public virtual string EditorFormattedValue => EditorSupport.Formatted(this);
+        public virtual void InitializeContext(GridCell cell, CellVisualStyle style) => EditorSupport.Initialize(this, cell);
+        public virtual Size GetProposedSize(Graphics g, GridCell cell, CellVisualStyle style, Size constraintSize) => PreferredSize;
+        public virtual bool BeginEdit(bool selectAll) => true;
+        public virtual bool EndEdit() => true;
+        public virtual bool CancelEdit() => true;
+        public virtual void CellRender(Graphics g) => EditorCell?.CellRender(this, g);
+        public virtual void CellKeyDown(KeyEventArgs e) { }
+        public virtual bool WantsInputKey(Keys key, bool gridWantsKey) => !gridWantsKey;
+        public virtual void OnCellMouseMove(MouseEventArgs e) { }
+        public virtual void OnCellMouseEnter(EventArgs e) { }
+        public virtual void OnCellMouseLeave(EventArgs e) { }
+        public virtual void OnCellMouseUp(MouseEventArgs e) { }
+        public virtual void OnCellMouseDown(MouseEventArgs e) { }
+        #endregion
+    }
+
+    /// <summary>Gauge cell; its value is that of the gauge's first pointer.</summary>
+    public class GridGaugeEditControl : DevComponents.Instrumentation.GaugeControl, IGridCellEditControl
+    {
+        private DevComponents.Instrumentation.GaugePointer Pointer =>
+            LinearScales.Count > 0 && LinearScales[0].Pointers.Count > 0 ? LinearScales[0].Pointers[0] : null;
+
+        public virtual object EditorValue
+        {
+            get => Pointer?.Value;
+            set { var p = Pointer; if (p != null) p.Value = EditorSupport.ToDouble(value); }
+        }
+        public virtual Type EditorValueType => typeof(double);
+        #region common members
+        public GridCell EditorCell { get; set; }
+        public Bitmap EditorCellBitmap { get; set; }
+        public EditorPanel EditorPanel { get; set; }
+        public bool SuspendUpdate { get; set; }
+        public virtual bool EditorValueChanged { get; set; }
+        public virtual CellEditMode CellEditMode => CellEditMode.InPlace;
+        public virtual bool CanInterrupt => true;
+        public virtual StretchBehavior StretchBehavior => StretchBehavior.Both;
+        public virtual ValueChangeBehavior ValueChangeBehavior => ValueChangeBehavior.InvalidateRender;
+        public virtual string EditorFormattedValue => EditorSupport.Formatted(this);
+        public virtual void InitializeContext(GridCell cell, CellVisualStyle style) => EditorSupport.Initialize(this, cell);
+        public virtual Size GetProposedSize(Graphics g, GridCell cell, CellVisualStyle style, Size constraintSize) => PreferredSize;
+        public virtual bool BeginEdit(bool selectAll) => true;
+        public virtual bool EndEdit() => true;
+        public virtual bool CancelEdit() => true;
+        public virtual void CellRender(Graphics g) => EditorCell?.CellRender(this, g);
+        public virtual void CellKeyDown(KeyEventArgs e) { }
+        public virtual bool WantsInputKey(Keys key, bool gridWantsKey) => !gridWantsKey;
+        public virtual void OnCellMouseMove(MouseEventArgs e) { }
+        public virtual void OnCellMouseEnter(EventArgs e) { }
+        public virtual void OnCellMouseLeave(EventArgs e) { }
+        public virtual void OnCellMouseUp(MouseEventArgs e) { }
+        public virtual void OnCellMouseDown(MouseEventArgs e) { }
+        #endregion
+    }
+
+    /// <summary>Drop-down tree cell; its value is the selected node's Tag (or, without one, its text).</summary>
+    public class GridComboTreeEditControl : ComboTree, IGridCellEditControl
+    {
+        public GridComboTreeEditControl() { SelectedIndexChanged += (s, e) => EditorSupport.Changed(this); }
+
+        public virtual object EditorValue
+        {
+            get => SelectedNode == null ? null : SelectedNode.Tag ?? SelectedNode.Text;
+            set => SelectedNode = value == null ? null : FindNode(Nodes, value);
+        }
+        public virtual Type EditorValueType => typeof(object);
+
+        private static AdvTree.Node FindNode(AdvTree.NodeCollection nodes, object value)
+        {
+            foreach (var n in nodes)
+            {
+                if (Equals(n.Tag, value) || n.Text == Convert.ToString(value)) return n;
+                var found = FindNode(n.Nodes, value);
+                if (found != null) return found;
+            }
+            return null;
+        }
         #region common members
         public GridCell EditorCell { get; set; }
         public Bitmap EditorCellBitmap { get; set; }
