@@ -198,8 +198,6 @@ namespace DevComponents.DotNetBar
         public Button NextButtonControl => next;
         public Button BackButtonControl => back;
         public Button FinishButtonControl => finish;
-        public Button CancelButtonControl => cancel;
-        public Button HelpButtonControl => help;
 
         public event WizardCancelPageChangeEventHandler WizardPageChanging;
         public event WizardPageChangeEventHandler WizardPageChanged;
