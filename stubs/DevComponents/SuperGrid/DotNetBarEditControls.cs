@@ -16,8 +16,11 @@ namespace DevComponents.DotNetBar.SuperGrid
     {
         public GridTextBoxXEditControl() { BorderStyle = BorderStyle.None; TextChanged += (s, e) => EditorSupport.Changed(this); }
 
-        public virtual object EditorValue { get => Text; set => Text = Convert.ToString(value); }
+        public virtual object EditorValue { get => Text; set => Text = GetValue(value); }
         public virtual Type EditorValueType => typeof(string);
+
+        /// <summary>The text the editor shows for a cell value.</summary>
+        public virtual string GetValue(object value) => Convert.ToString(value);
 
         #region common members
         public GridCell EditorCell { get; set; }
