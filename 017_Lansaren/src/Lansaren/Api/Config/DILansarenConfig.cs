@@ -1,7 +1,9 @@
 using Autofac;
+using calmeZo.Utilities.Logging;
 using Lansaren.Api.Services;
 using Lansaren.Api.Services.Interfaces;
 using RestSharp;
+using Serilog;
 
 namespace Lansaren.Api.Config
 {
@@ -29,6 +31,8 @@ namespace Lansaren.Api.Config
                 var builder = new ContainerBuilder();
                 // One RestClient instance is shared by every service that takes IRestClient.
                 builder.RegisterInstance(lansarenClient).As<IRestClient>();
+                // Every service logs through the one logger it is handed.
+                builder.Register(c => LogManager.GetLogger("Lansaren.Api")).As<ILogger>();
 
                 builder.RegisterType<AuthenticationService>().As<IAuthenticationService>().SingleInstance();
                 builder.RegisterType<DriveService>().As<IDriveService>();

@@ -26,6 +26,12 @@ namespace Lansaren.Api.Services
         /// </summary>
         public bool IsAuthenticated { get { return _credentials != null && !String.IsNullOrEmpty(_credentials.Token); } }
 
+        public AuthenticationService(IRestClient restClient, ILogger logger = null)
+        {
+            _restClient = restClient;
+            _logger = logger;
+        }
+
         /// <summary>
         /// password authentication on Azure AD
         /// </summary>

@@ -38,6 +38,13 @@ namespace Lansaren.Api.Services
             // Throws LicenseException when HardwareLicenseProvider grants no valid license.
             LicenseManager.Validate(typeof(DriveService));
         }
+
+        public DriveService(IRestClient restClient, IAuthenticationService authenticationService, ILogger logger = null)
+        {
+            _restClient = restClient;
+            _authenticationService = authenticationService;
+            _logger = logger;
+        }
         #endregion
 
         #region properties

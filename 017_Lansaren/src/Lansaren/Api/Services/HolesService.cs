@@ -31,6 +31,13 @@ namespace Lansaren.Api.Services
         /// </summary>
         private readonly ILogger logger;
 
+        public HolesService(IRestClient restClient, IAuthenticationService authenticationService, ILogger logger = null)
+        {
+            this.restClient = restClient;
+            this.authenticationService = authenticationService;
+            this.logger = logger;
+        }
+
         /// <summary>
         /// Gets a hole.
         /// </summary>

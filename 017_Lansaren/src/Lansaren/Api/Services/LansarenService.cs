@@ -217,10 +217,10 @@ namespace Lansaren.Api.Services
                 // together between the older and newer scheme.
                 if (!ConfigurationManager.AppSettings.AllKeys.Contains("ExactareAccessTokenUrl"))
                 {
-                    return Resources.OldApiSecret;
+                    return Properties.Resources.OldApiSecret;
                 }
 
-                return Resources.ApiSecret;
+                return Properties.Resources.ApiSecret;
             }
         }
 

@@ -20,6 +20,13 @@ namespace Lansaren.Api.Services
         private readonly IAuthenticationService _authenticationService;
         private readonly ILogger _logger;
 
+        public SitesService(IRestClient client, IAuthenticationService authenticationService, ILogger logger = null)
+        {
+            _client = client;
+            _authenticationService = authenticationService;
+            _logger = logger;
+        }
+
         public async Task<Site> GetSiteAsync(int siteId)
         {
             // The siteId is attached as a structured log property, not placed in the message text.
