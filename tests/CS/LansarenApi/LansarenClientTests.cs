@@ -1,0 +1,113 @@
+using System;
+using System.Collections.Generic;
+using System.Configuration;
+using System.IO;
+using System.Linq;
+using System.Net;
+using System.Net.Sockets;
+using Lansaren.Api.Services;
+using Lansaren.Data.Entities;
+using LansarenStub;
+using Xunit;
+
+namespace LansarenApiTests
+{
+    /// <summary>
+    /// The client, as the program reaches it through LansarenService, against the stand-in service on
+    /// a free port of this machine. The client runs in an application domain of its own whose config
+    /// file points it at the service (the settings are read once per domain).
+    /// </summary>
+    public class LansarenClientTests
+    {
+        [Fact]
+        public void SignedInRingWithItsHolesIsSentAndReadBack()
+        {
+            RunAgainstService(SignInAndSendRing);
+        }
+
+        [Fact]
+        public void WrongPasswordIsRefused()
+        {
+            RunAgainstService(SignInWithWrongPassword);
+        }
+
+        private static void SignInAndSendRing()
+        {
+            LansarenService.AuthenticationService.LoginAsync("driller", "s3cret").GetAwaiter().GetResult();
+            Assert.True(LansarenService.AuthenticationService.IsAuthenticated);
+
+            var rings = LansarenService.RingsService;
+            var sent = new Ring
+            {
+                Name = "R7",
+                FacingAzimuth = 92.5f,
+                Holes = new List<Hole> { new Hole { Name = "H1", TargetLength = 12.5 }, new Hole { Name = "H2", TargetDip = 45 } }
+            };
+            var posted = rings.PostRingAsync(sent).GetAwaiter().GetResult();
+            Assert.NotEqual(0, posted.Id);
+
+            var ring = rings.GetRingAsync(posted.Id).GetAwaiter().GetResult();
+            Assert.Equal("R7", ring.Name);
+            Assert.Equal(92.5f, ring.FacingAzimuth);
+            var holes = rings.GetRingHolesAsync(posted.Id).GetAwaiter().GetResult();
+            Assert.Equal(new[] { "H1", "H2" }, holes.Select(h => h.Name).OrderBy(n => n));
+            Assert.All(holes, h => Assert.Equal(posted.Id, h.RingId));
+            var hole = LansarenService.HolesService.GetHoleAsync(holes.Single(h => h.Name == "H1").Id).GetAwaiter().GetResult();
+            Assert.Equal(12.5, hole.TargetLength);
+        }
+
+        private static void SignInWithWrongPassword()
+        {
+            LansarenService.AuthenticationService.LoginAsync("driller", "guess").GetAwaiter().GetResult();
+
+            Assert.False(LansarenService.AuthenticationService.IsAuthenticated);
+            Assert.Equal("invalid username or password", LansarenService.AuthenticationService.AuthenticationError.ErrorDescription);
+        }
+
+        private static void RunClient()
+        {
+            // The assertions' exceptions can't cross domains; their text does.
+            try
+            {
+                ((CrossAppDomainDelegate)AppDomain.CurrentDomain.GetData("client"))();
+            }
+            catch (Exception e)
+            {
+                throw new Exception(e.ToString());
+            }
+        }
+
+        private static void RunAgainstService(CrossAppDomainDelegate client)
+        {
+            var probe = new TcpListener(IPAddress.Loopback, 0);
+            probe.Start();
+            var port = ((IPEndPoint)probe.LocalEndpoint).Port;
+            probe.Stop();
+
+            var setup = AppDomain.CurrentDomain.SetupInformation;
+            var configFile = Path.Combine(Path.GetTempPath(), "LansarenApiTests." + port + ".config");
+            File.Copy(setup.ConfigurationFile, configFile, true);
+            var config = ConfigurationManager.OpenMappedExeConfiguration(new ExeConfigurationFileMap { ExeConfigFilename = configFile }, ConfigurationUserLevel.None);
+            config.AppSettings.Settings.Add("ExactareApiUrl", "http://localhost:" + port);
+            config.AppSettings.Settings.Add("ExactareSuffixAccessTokenUrl", "/token");
+            config.AppSettings.Settings.Add("ExactareRingsUri", "/rings");
+            config.AppSettings.Settings.Add("ExactareHolesUri", "/holes");
+            config.Save();
+
+            var domain = AppDomain.CreateDomain("LansarenClient", null, new AppDomainSetup { ApplicationBase = setup.ApplicationBase, ConfigurationFile = configFile });
+            try
+            {
+                using (new LansarenServiceHost(port, new Dictionary<string, string> { { "driller", "s3cret" } }, "/token"))
+                {
+                    domain.SetData("client", client);
+                    domain.DoCallBack(RunClient);
+                }
+            }
+            finally
+            {
+                AppDomain.Unload(domain);
+                File.Delete(configFile);
+            }
+        }
+    }
+}
