@@ -94,3 +94,29 @@ Namespace Converter
     End Class
 
 End Namespace
+
+Namespace Converter
+
+    ''' <summary>Shows an angle kept in degrees with its degree sign ("30.00°") and reads it back.</summary>
+    Public Class AngleDegreeTypeConverter
+        Inherits TypeConverter
+
+        Public Overrides Function CanConvertFrom(context As ITypeDescriptorContext, sourceType As Type) As Boolean
+            Return sourceType Is GetType(String) OrElse MyBase.CanConvertFrom(context, sourceType)
+        End Function
+
+        Public Overrides Function ConvertFrom(context As ITypeDescriptorContext, culture As CultureInfo, value As Object) As Object
+            If TypeOf value Is String Then Return Double.Parse(CStr(value).Replace("°", "").Trim(), If(culture, CultureInfo.CurrentCulture))
+            Return MyBase.ConvertFrom(context, culture, value)
+        End Function
+
+        Public Overrides Function ConvertTo(context As ITypeDescriptorContext, culture As CultureInfo, value As Object, destinationType As Type) As Object
+            If destinationType Is GetType(String) AndAlso (TypeOf value Is Double OrElse TypeOf value Is Single) Then
+                Return CDbl(value).ToString("F2", If(culture, CultureInfo.CurrentCulture)) & "°"
+            End If
+            Return MyBase.ConvertTo(context, culture, value, destinationType)
+        End Function
+
+    End Class
+
+End Namespace

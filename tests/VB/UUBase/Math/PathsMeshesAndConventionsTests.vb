@@ -63,6 +63,11 @@ Namespace UUBase.Math
             Assert.Single(overlap)
             Near(4, overlap(0).Area(), 0.001)
             Assert.Empty(a.Intersect(New PolygonF({New PointF(10, 10), New PointF(11, 10), New PointF(11, 11)})))
+            Dim hull = Mesh.CreateBox(New Point3(0, 0, 0), New Point3(2, 3, 4)).CalculateHull(New CoordinatePlane3(Point3.Origin, Vector3.North))
+            Assert.Single(hull)
+            Near(8, hull(0).Area(), 0.001)
+            Dim band = New PolylineF({New PointF(0, 0), New PointF(10, 0)}, Nothing).CreatePolylineOutline(1, False)
+            Near(20, band.Single().Area(), 0.01)
         End Sub
 
         <Fact>

@@ -36,6 +36,15 @@ Namespace Common.Math.Geometry
             Return New Vector2(a.X - b.X, a.Y - b.Y)
         End Operator
 
+        Public Shared Operator =(a As Point2, b As Point2) As Boolean
+            If a Is Nothing OrElse b Is Nothing Then Return a Is b
+            Return a.X = b.X AndAlso a.Y = b.Y
+        End Operator
+
+        Public Shared Operator <>(a As Point2, b As Point2) As Boolean
+            Return Not a = b
+        End Operator
+
         Public Shared Operator +(p As Point2, v As Vector2) As Point2
             Return New Point2(p.X + v.X, p.Y + v.Y)
         End Operator
@@ -65,6 +74,11 @@ Namespace Common.Math.Geometry
         Public Sub New(x As Double, y As Double)
             Me.X = x
             Me.Y = y
+        End Sub
+
+        ''' <summary>The position vector of p.</summary>
+        Public Sub New(p As Point2)
+            Me.New(p.X, p.Y)
         End Sub
 
         Public Function length() As Double
@@ -393,6 +407,21 @@ Namespace Common.Math.Geometry
             Return GetPointOnPlolyline(d)
         End Function
 
+        Public Shared Function GetPointOnPlolyline(polyline As PolylineF, d As Single) As PointF
+            Return polyline.GetPointOnPlolyline(d)
+        End Function
+
+        ''' <summary>
+        ''' The outline of the band of the given half width round the chain, with round ends or, without
+        ''' endCaps, square-cut ones.
+        ''' </summary>
+        Public Function CreatePolylineOutline(radius As Single, endCaps As Boolean) As List(Of ComplexPolygonF)
+            Dim path As New Clipper2Lib.PathD(Points.Select(Function(p) New Clipper2Lib.PointD(p.X, p.Y)))
+            Dim solution = Clipper2Lib.Clipper.InflatePaths(New Clipper2Lib.PathsD From {path}, radius, Clipper2Lib.JoinType.Round,
+                                                            If(endCaps, Clipper2Lib.EndType.Round, Clipper2Lib.EndType.Butt), 2.0, 4)
+            Return PolygonF.Nest(solution)
+        End Function
+
         Public Shared Function GetProjectionComponent(polyline As PolylineF, p As PointF) As Single
             Return polyline.GetProjectionComponent(p)
         End Function
@@ -481,6 +510,20 @@ Namespace Common.Math.Geometry
             Return solution.Select(Function(path) New PolygonF(path.Select(Function(pt) New PointF(CSng(pt.x), CSng(pt.y))))).ToList()
         End Function
 
+        ''' <summary>Outlines and holes from a clipping result: counter-clockwise paths are outlines, the others holes of the outline round them.</summary>
+        Friend Shared Function Nest(paths As Clipper2Lib.PathsD) As List(Of ComplexPolygonF)
+            Dim polys = paths.Select(Function(path) New PolygonF(path.Select(Function(pt) New PointF(CSng(pt.x), CSng(pt.y))))).Where(Function(p) p.Points.Count > 2).ToList()
+            Dim outers = polys.Where(Function(p) p.SignedArea() > 0).ToList()
+            Dim holes = polys.Where(Function(p) p.SignedArea() <= 0).ToList()
+            Return outers.Select(Function(o) New ComplexPolygonF(o, holes.Where(Function(h) o.Contains(h.Points(0))))).ToList()
+        End Function
+
+        ''' <summary>The outline covering all the polygons.</summary>
+        Public Shared Function Union(polygons As IEnumerable(Of PolygonF)) As List(Of ComplexPolygonF)
+            Dim subject As New Clipper2Lib.PathsD(polygons.Select(Function(p) ToPath(p)))
+            Return Nest(Clipper2Lib.Clipper.Union(subject, Nothing, Clipper2Lib.FillRule.NonZero, 6))
+        End Function
+
         Private Shared Function ToPath(polygon As PolygonF) As Clipper2Lib.PathD
             Dim path As New Clipper2Lib.PathD(polygon.Points.Count)
             For Each p In polygon.Points
@@ -547,6 +590,11 @@ Namespace Common.Math.Geometry
         Public Function GetBounds() As RectangleF
             If Points.Count = 0 Then Return RectangleF.Empty
             Return RectangleF.FromLTRB(Points.Min(Function(p) p.X), Points.Min(Function(p) p.Y), Points.Max(Function(p) p.X), Points.Max(Function(p) p.Y))
+        End Function
+
+        ''' <summary>The area of the figure the path closes (its last point joined to its first).</summary>
+        Public Function Area() As Double
+            Return If(Points.Count < 3, 0, New PolygonF(Points).Area())
         End Function
 
         ''' <summary>Whether p lies inside the figure the path closes (its last point joined to its first).</summary>

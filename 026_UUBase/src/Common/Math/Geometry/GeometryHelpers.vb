@@ -187,3 +187,61 @@ Namespace Common.Math.Geometry
     End Module
 
 End Namespace
+
+Namespace Common.Math.Geometry
+
+    ''' <summary>The world directions a projection can run along, or a custom one.</summary>
+    Public Enum VectorDirection
+        Up
+        Down
+        North
+        South
+        East
+        West
+        Custom
+    End Enum
+
+    ''' <summary>A rectangle lying in a plane: its middle, its sides and its turn about the plane's normal.</summary>
+    <Serializable>
+    Public Class RotatedRectangle
+
+        Private ReadOnly _frame As CoordinatePlane3
+
+        ''' <summary>The rectangle with two opposite corners, its sides along the plane's own axes.</summary>
+        Public Sub New(plane As Plane3, corner1 As Point3, corner2 As Point3)
+            _frame = New CoordinatePlane3(plane)
+            Dim a = _frame.World3d_To_Local2d(corner1), b = _frame.World3d_To_Local2d(corner2)
+            Midpoint = _frame.getPointAt((a.X + b.X) / 2.0, (a.Y + b.Y) / 2.0)
+            Width = System.Math.Abs(b.X - a.X)
+            Height = System.Math.Abs(b.Y - a.Y)
+            Rotation = 0
+        End Sub
+
+        ''' <summary>The rectangle through four corners in order; its width runs from the first to the second.</summary>
+        Public Sub New(plane As Plane3, p1 As Point3, p2 As Point3, p3 As Point3, p4 As Point3)
+            _frame = New CoordinatePlane3(plane)
+            Midpoint = plane.project(New Point3((p1.X + p2.X + p3.X + p4.X) / 4, (p1.Y + p2.Y + p3.Y + p4.Y) / 4, (p1.Z + p2.Z + p3.Z + p4.Z) / 4))
+            Width = Point3.distanceBetween(p1, p2)
+            Height = Point3.distanceBetween(p2, p3)
+            Dim side = p2 - p1
+            Rotation = System.Math.Atan2(side.dotProduct(_frame.vVector), side.dotProduct(_frame.uVector))
+        End Sub
+
+        Public ReadOnly Property Midpoint As Point3
+        Public ReadOnly Property Width As Double
+        Public ReadOnly Property Height As Double
+        ''' <summary>The turn of the width side from the plane's uVector, in radians, counter-clockwise about the normal.</summary>
+        Public ReadOnly Property Rotation As Double
+
+        ''' <summary>The four corners, counter-clockwise about the plane's normal.</summary>
+        Public Function GetCornerPoints() As List(Of Point3)
+            Dim n = _frame.normal
+            Dim w = n.Rotate(Rotation, _frame.uVector)
+            Dim h = n.Rotate(Rotation, _frame.vVector)
+            Dim hw = Width / 2, hh = Height / 2
+            Return New List(Of Point3) From {Midpoint - hw * w - hh * h, Midpoint + hw * w - hh * h, Midpoint + hw * w + hh * h, Midpoint - hw * w + hh * h}
+        End Function
+
+    End Class
+
+End Namespace

@@ -334,6 +334,39 @@ Namespace Common.Math.Geometry
             Return e2.dotProduct(q) / det
         End Function
 
+        ''' <summary>Where the ray from p along direction first meets any of the meshes within searchDistance; Nothing when it does not.</summary>
+        Public Shared Function FindIntersectionWith(meshes As IEnumerable(Of Mesh), p As Point3, direction As Vector3, searchDistance As Double) As Point3
+            If meshes Is Nothing Then Return Nothing
+            Dim dir = direction.norm()
+            Dim best = Double.PositiveInfinity
+            For Each m In meshes
+                If m Is Nothing Then Continue For
+                For i = 0 To m._triangleIndices.Length - 1
+                    Dim c = m.Triangle(i)
+                    Dim t = RayTriangle(p, dir, c(0), c(1), c(2))
+                    If Not Double.IsNaN(t) AndAlso t >= 0 AndAlso t <= searchDistance AndAlso t < best Then best = t
+                Next
+            Next
+            Return If(Double.IsInfinity(best), Nothing, p + best * dir)
+        End Function
+
+        ''' <summary>The two meshes as one, their coinciding points merged.</summary>
+        Public Shared Function FaceMerge(a As Mesh, b As Mesh) As Mesh
+            Return CombineMeshes({a, b}).withDuplicatePointsRemoved()
+        End Function
+
+        ''' <summary>The outline of the mesh seen along the plane's normal, in the plane's XZ frame (see CoordinatePlane3).</summary>
+        Public Function CalculateHull(plane As Plane3) As List(Of ComplexPolygonF)
+            Dim frame = TryCast(plane, CoordinatePlane3)
+            If frame Is Nothing Then frame = New CoordinatePlane3(plane)
+            Dim m = frame.getXZTransform()
+            Dim flat = _points.Select(Function(p) p.To2d(m)).ToArray()
+            Dim triangles = _triangleIndices.Select(Function(t) New PolygonF({flat(t.P1), flat(t.P2), flat(t.P3)})).
+                Where(Function(p) p.Area() > 0).
+                Select(Function(p) If(p.SignedArea() < 0, New PolygonF(Enumerable.Reverse(p.Points)), p))
+            Return PolygonF.Union(triangles)
+        End Function
+
         ''' <summary>Whether p lies inside the closed mesh: a ray from it crosses the surface an odd number of times.</summary>
         Public Function Contains(p As Point3) As Boolean
             Dim dir = New Vector3(0.5773, 0.5774, 0.5775).norm()

@@ -38,6 +38,31 @@ Namespace Common.Math.Geometry
             End Get
         End Property
 
+        ''' <summary>The unit vector from the first point to the last.</summary>
+        Public ReadOnly Property Direction As Vector3
+            Get
+                Return (_pointList(_pointList.Count - 1) - _pointList(0)).norm()
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Points every sampleDistance along the chain, from minimumDepth to maximumDepth along it
+        ''' (within its length; a maximum of zero or less means its end).
+        ''' </summary>
+        Public Function DiscretizeLineIntoPoints(sampleDistance As Double, minimumDepth As Double, maximumDepth As Double) As List(Of Point3)
+            Dim result As New List(Of Point3)
+            If _pointList.Count = 0 OrElse sampleDistance <= 0 Then Return result
+            Dim total = length()
+            Dim lo = System.Math.Max(0, minimumDepth)
+            Dim hi = If(maximumDepth > 0, System.Math.Min(total, maximumDepth), total)
+            Dim d = lo
+            Do While d <= hi + 0.000000001
+                result.Add(getPointAt(d))
+                d += sampleDistance
+            Loop
+            Return result
+        End Function
+
         Public Function GetSegments() As List(Of LineSegment)
             Return Segments
         End Function

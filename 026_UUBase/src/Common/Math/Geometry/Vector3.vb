@@ -173,6 +173,13 @@ Namespace Common.Math.Geometry
             Return Not (Double.IsNaN(X) OrElse Double.IsNaN(Y) OrElse Double.IsNaN(Z) OrElse Double.IsInfinity(X) OrElse Double.IsInfinity(Y) OrElse Double.IsInfinity(Z)) AndAlso magnitude() > 0
         End Function
 
+        ''' <summary>A unit vector square to this one (horizontal where it can be).</summary>
+        Public Function GetOrthogonalVector() As Vector3
+            Dim n = norm()
+            Dim other = If(System.Math.Abs(n.Z) < 0.9, Up, East)
+            Return n.crossProduct(other).norm()
+        End Function
+
         Public Function toDoubles() As Double()
             Return {X, Y, Z}
         End Function

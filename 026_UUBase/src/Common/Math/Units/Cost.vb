@@ -37,3 +37,51 @@ Namespace Common.Math.Units
     End Class
 
 End Namespace
+
+Namespace Common.Math.Units
+
+    ''' <summary>Converts a quantity given per length (a time per metre, say), from per base unit to per target unit.</summary>
+    <Serializable>
+    Public Class FixedUnitPerLengthConverter
+        Inherits UnitConverter
+
+        Public Sub New()
+            Me.New(String.Empty, Length.Unit.Meter, Length.Unit.Foot)
+        End Sub
+
+        Public Sub New(baseIndex As Integer, targetIndex As Integer)
+            Me.New(String.Empty, CType(baseIndex, Length.Unit), CType(targetIndex, Length.Unit))
+        End Sub
+
+        ''' <param name="name">The name of what is counted per length, as it is written before "/m".</param>
+        Public Sub New(name As String, baseUnit As Length.Unit, targetUnit As Length.Unit)
+            MyBase.New(PerTable(name, Length.Table), baseUnit, targetUnit)
+        End Sub
+
+        Friend Shared Function PerTable(name As String, table As UnitDefinition()) As UnitDefinition()
+            Return table.Select(Function(u) New UnitDefinition(name & "/" & u.Name, 1 / u.Factor)).ToArray()
+        End Function
+
+    End Class
+
+    ''' <summary>Converts a quantity given per mass (a cost per tonne, say), from per base unit to per target unit.</summary>
+    <Serializable>
+    Public Class FixedUnitPerWeightUnitConverter
+        Inherits UnitConverter
+
+        Public Sub New()
+            Me.New(String.Empty, Weight.Unit.MetricTons, Weight.Unit.ShortTons)
+        End Sub
+
+        Public Sub New(baseIndex As Integer, targetIndex As Integer)
+            Me.New(String.Empty, CType(baseIndex, Weight.Unit), CType(targetIndex, Weight.Unit))
+        End Sub
+
+        ''' <param name="name">The name of what is counted per mass, as it is written before "/t".</param>
+        Public Sub New(name As String, baseUnit As Weight.Unit, targetUnit As Weight.Unit)
+            MyBase.New(FixedUnitPerLengthConverter.PerTable(name, Weight.Table), baseUnit, targetUnit)
+        End Sub
+
+    End Class
+
+End Namespace
