@@ -293,7 +293,12 @@ namespace DevComponents.AdvTree
             set => SelectNode(value, eTreeAction.Code);
         }
 
-        public int SelectedIndex => SelectedNode?.Index ?? -1;
+        /// <summary>Index of the selected node among its siblings; -1 clears the selection, another value selects that top node.</summary>
+        public int SelectedIndex
+        {
+            get => SelectedNode?.Index ?? -1;
+            set => SelectedNode = value >= 0 && value < TopNodes.Count ? TopNodes[value] : null;
+        }
 
         /// <summary>Selects a node alone (Nothing clears the selection); BeforeNodeSelect handlers may cancel.</summary>
         public void SelectNode(Node node, eTreeAction action)

@@ -41,12 +41,11 @@ namespace DevComponents.DotNetBar.Charts
 
     public class SeriesPointCollection : Collection<SeriesPoint>
     {
-        private readonly ChartSeries _owner;
-        internal SeriesPointCollection(ChartSeries owner) { _owner = owner; }
-        protected override void InsertItem(int index, SeriesPoint item) { base.InsertItem(index, item); _owner.Changed(); }
-        protected override void SetItem(int index, SeriesPoint item) { base.SetItem(index, item); _owner.Changed(); }
-        protected override void RemoveItem(int index) { base.RemoveItem(index); _owner.Changed(); }
-        protected override void ClearItems() { base.ClearItems(); _owner.Changed(); }
+        internal ChartSeries Owner { get; set; }
+        protected override void InsertItem(int index, SeriesPoint item) { base.InsertItem(index, item); Owner?.Changed(); }
+        protected override void SetItem(int index, SeriesPoint item) { base.SetItem(index, item); Owner?.Changed(); }
+        protected override void RemoveItem(int index) { base.RemoveItem(index); Owner?.Changed(); }
+        protected override void ClearItems() { base.ClearItems(); Owner?.Changed(); }
     }
 
     /// <summary>Something drawn over a series (a trend line).</summary>
@@ -67,7 +66,9 @@ namespace DevComponents.DotNetBar.Charts
     {
         private bool _visible = true;
 
-        public ChartSeries() { SeriesPoints = new SeriesPointCollection(this); }
+        private SeriesPointCollection _points;
+
+        public ChartSeries() { SeriesPoints = new SeriesPointCollection(); }
         public ChartSeries(string name) : this() { Name = name; }
         public ChartSeries(string name, SeriesType type) : this(name) { SeriesType = type; }
 
@@ -75,7 +76,11 @@ namespace DevComponents.DotNetBar.Charts
         public string LegendText { get; set; }
         public object Tag { get; set; }
         public SeriesType SeriesType { get; set; } = SeriesType.Line;
-        public SeriesPointCollection SeriesPoints { get; }
+        public SeriesPointCollection SeriesPoints
+        {
+            get => _points;
+            set { _points = value ?? new SeriesPointCollection(); _points.Owner = this; Changed(); }
+        }
         public Collection<ChartIndicator> ChartIndicators { get; } = new Collection<ChartIndicator>();
         public Tbool CrosshairHighlightPoints { get; set; }
         public BarFillRange BarFillRange { get; set; }

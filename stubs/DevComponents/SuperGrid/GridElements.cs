@@ -641,7 +641,9 @@ namespace DevComponents.DotNetBar.SuperGrid
         public GridCell this[int index] => Cells[index];
         public GridCell this[string columnName] => Cells[columnName];
 
-        public bool IsDeleted { get; internal set; }
+        /// <summary>Whether the row is deleted; a deleted row is hidden until it is purged.</summary>
+        public bool IsDeleted { get => _deleted; set { _deleted = value; Visible = !value; InvalidateLayout(); } }
+        private bool _deleted;
         public bool IsRowFilteredOut => false;
         public void SetActive() => GridPanel?.SetActiveRow(this);
         public bool IsInsertRow => false;

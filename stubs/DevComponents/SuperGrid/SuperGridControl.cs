@@ -667,7 +667,6 @@ namespace DevComponents.DotNetBar.SuperGrid
                 if (!panel.RemoveBoundItem(row))
                 {
                     row.IsDeleted = true;
-                    row.Visible = false;
                 }
                 panel.SetSelected(row, false);
             }
