@@ -780,6 +780,13 @@ namespace DevComponents.DotNetBar.SuperGrid
         /// <summary>Stores the edit control's value in the cell.</summary>
         public void UpdateCellValue(IGridCellEditControl editControl) => Value = editControl.EditorValue;
 
+        /// <summary>Takes the edit control's changed value into the cell at once.</summary>
+        public void EditorValueChanged(IGridCellEditControl editControl)
+        {
+            editControl.EditorValueChanged = false;
+            Value = editControl.EditorValue;
+        }
+
         /// <summary>Tells the grid the edit control's value changed.</summary>
         public void SetEditorDirty(IGridCellEditControl editControl)
         {
