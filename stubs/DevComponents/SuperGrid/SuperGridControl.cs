@@ -20,6 +20,7 @@ namespace DevComponents.DotNetBar.SuperGrid
         private readonly HScrollBar _hScroll = new HScrollBar { Dock = DockStyle.Bottom, Visible = false };
         private IGridCellEditControl _editor;
         private GridCell _editCell;
+        private bool _closing;
         private int _rowsTop, _contentHeight, _contentWidth, _insertRowTop = -1, _groupByTop = -1;
         private GridColumn _pressedColumn;
         private readonly List<Tuple<Rectangle, GridColumn>> _groupBoxes = new List<Tuple<Rectangle, GridColumn>>();
@@ -97,7 +98,6 @@ namespace DevComponents.DotNetBar.SuperGrid
         public event EventHandler<GridCellValueChangedEventArgs> CellValueChanged;
         public event EventHandler<GridEditEventArgs> BeginEdit;
         public event EventHandler<GridEditEventArgs> EndEdit;
-        public event EventHandler<GridEditEventArgs> CancelEdit;
         public event EventHandler<GridCloseEditEventArgs> CloseEdit;
         public event EventHandler<GridGetCellFormattedValueEventArgs> GetCellFormattedValue;
         public event EventHandler<GridGetCellStyleEventArgs> GetCellStyle;
@@ -713,17 +713,22 @@ namespace DevComponents.DotNetBar.SuperGrid
         {
             var editor = _editor;
             var cell = _editCell;
-            if (editor == null) return true;
-            var e = new GridEditEventArgs(cell.GridPanel, cell, editor);
-            EndEdit?.Invoke(this, e);
-            if (!e.Cancel && editor.EditorValueChanged)
+            if (editor == null || _closing) return true;
+            _closing = true;
+            try
             {
-                editor.EditorValueChanged = false;
-                cell.Value = editor.EditorValue;
+                var e = new GridEditEventArgs(cell.GridPanel, cell, editor);
+                EndEdit?.Invoke(this, e);
+                if (!e.Cancel && editor.EditorValueChanged)
+                {
+                    editor.EditorValueChanged = false;
+                    cell.Value = editor.EditorValue;
+                }
+                editor.EndEdit();
+                CloseEditor(editor, cell);
+                return !e.Cancel;
             }
-            editor.EndEdit();
-            CloseEditor(editor, cell);
-            return !e.Cancel;
+            finally { _closing = false; }
         }
 
         /// <summary>Drops the edit; the cell keeps its value.</summary>
@@ -731,8 +736,7 @@ namespace DevComponents.DotNetBar.SuperGrid
         {
             var editor = _editor;
             var cell = _editCell;
-            if (editor == null) return;
-            CancelEdit?.Invoke(this, new GridEditEventArgs(cell.GridPanel, cell, editor));
+            if (editor == null || _closing) return;
             editor.CancelEdit();
             editor.EditorValueChanged = false;
             CloseEditor(editor, cell);
