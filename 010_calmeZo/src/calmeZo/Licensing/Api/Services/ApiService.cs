@@ -35,6 +35,12 @@ namespace calmeZo.Licensing.Api.Services
 
         #endregion
 
+        public ApiService(IAuthenticator authenticator, ILogger logger)
+        {
+            _authenticator = authenticator;
+            _logger = logger;
+        }
+
         #region Properties
 
         public IAuthenticator Authenticator
@@ -207,7 +213,7 @@ namespace calmeZo.Licensing.Api.Services
                 _logger.Error("Exception occurred", exception);
             }
 
-            return ActivateServerResult.Exception;
+            return ActivateServerResult.Unknown;
         }
 
         public async Task<string> DeactivateServerAsync()
@@ -251,16 +257,16 @@ namespace calmeZo.Licensing.Api.Services
                         return LicenseImportResult.LicenseAlreadyImported;
                     case HttpStatusCode.InternalServerError:
                         _logger.Information("Unexpected error");
-                        return LicenseImportResult.LicenseImportFailed;
+                        return LicenseImportResult.LicenseImportError;
                     default:
                         _logger.Information("License import successful");
-                        return LicenseImportResult.LicenseImportSuccess;
+                        return LicenseImportResult.LicenseImported;
                 }
             }
             catch (Exception exception)
             {
                 _logger.Error("Exception occurred", exception);
-                return LicenseImportResult.Exception;
+                return LicenseImportResult.LicenseImportError;
             }
         }
 
@@ -431,7 +437,7 @@ namespace calmeZo.Licensing.Api.Services
                 _logger.Error("Exception occurred", exception);
             }
 
-            return RegistrationStatus.Unregistered;
+            return RegistrationStatus.NotRegistered;
         }
 
         public async Task<RegistrationResponseDto> RegisterAsync()

@@ -25,5 +25,6 @@ namespace calmeZo.Licensing.Common.Extensions
     ActivationRequest = 11, // 0x0000000B
     ServerInformation = 13, // 0x0000000D
     Ssl = 15, // 0x0000000F
+    calmeZoRegistrationAuthorityRoot = 17,
   }
 }

@@ -3,7 +3,7 @@ using System.ComponentModel;
 namespace calmeZo.Licensing.Common.Extensions
 {
   /// <summary>
-  /// LicenseImported is zero; the other three are distinct failure causes.
+  /// LicenseImported is zero; the others are distinct failure causes.
   /// </summary>
   public enum LicenseImportResult
   {
@@ -15,5 +15,7 @@ namespace calmeZo.Licensing.Common.Extensions
     LicenseValidationError,
     [Description("License import error")]
     LicenseImportError,
+    [Description("License already imported")]
+    LicenseAlreadyImported,
   }
 }

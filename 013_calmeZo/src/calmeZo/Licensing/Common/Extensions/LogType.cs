@@ -10,5 +10,6 @@ namespace calmeZo.Licensing.Common.Extensions
     Sensitive = 2,
     Enum = 3,
     Primitive = 4,
+    Json = 5,
   }
 }
