@@ -120,3 +120,35 @@ Namespace Converter
     End Class
 
 End Namespace
+
+Namespace Converter
+
+    ''' <summary>Shows a point of a drawing as "X; Y" and reads it back.</summary>
+    Public Class PointFTypeConverter
+        Inherits TypeConverter
+
+        Public Overrides Function CanConvertFrom(context As ITypeDescriptorContext, sourceType As Type) As Boolean
+            Return sourceType Is GetType(String) OrElse MyBase.CanConvertFrom(context, sourceType)
+        End Function
+
+        Public Overrides Function ConvertFrom(context As ITypeDescriptorContext, culture As CultureInfo, value As Object) As Object
+            If TypeOf value Is String Then
+                Dim c = If(culture, CultureInfo.CurrentCulture)
+                Dim parts = CStr(value).Split(";"c)
+                If parts.Length <> 2 Then Throw New FormatException("A point is written as X; Y.")
+                Return New PointF(Single.Parse(parts(0).Trim(), c), Single.Parse(parts(1).Trim(), c))
+            End If
+            Return MyBase.ConvertFrom(context, culture, value)
+        End Function
+
+        Public Overrides Function ConvertTo(context As ITypeDescriptorContext, culture As CultureInfo, value As Object, destinationType As Type) As Object
+            If destinationType Is GetType(String) AndAlso TypeOf value Is PointF Then
+                Dim p = DirectCast(value, PointF)
+                Return String.Format(If(culture, CultureInfo.CurrentCulture), "{0}; {1}", p.X, p.Y)
+            End If
+            Return MyBase.ConvertTo(context, culture, value, destinationType)
+        End Function
+
+    End Class
+
+End Namespace

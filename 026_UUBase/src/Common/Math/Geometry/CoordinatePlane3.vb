@@ -135,6 +135,12 @@ Namespace Common.Math.Geometry
             Return _origin + u * _u + v * _v
         End Function
 
+        ''' <summary>Whether the two frames have origins and axes within tolerance of each other.</summary>
+        Public Shared Function EffectivelyEquals(a As CoordinatePlane3, b As CoordinatePlane3, tolerance As Double) As Boolean
+            If a Is Nothing OrElse b Is Nothing Then Return a Is b
+            Return Point3.distanceBetween(a._origin, b._origin) <= tolerance AndAlso (a._u - b._u).magnitude() <= tolerance AndAlso (a._v - b._v).magnitude() <= tolerance
+        End Function
+
         Public Overrides Function Equals(obj As Object) As Boolean
             Dim p = TryCast(obj, CoordinatePlane3)
             Return p IsNot Nothing AndAlso p.origin = _origin AndAlso p.uVector = _u AndAlso p.vVector = _v

@@ -235,6 +235,21 @@ Namespace Common.Math.Geometry
             _boundingBox = _points.boundingBox()
         End Sub
 
+        ''' <summary>The open edges of the mesh as loops of points.</summary>
+        Public Function getBoundaries() As List(Of List(Of Point3))
+            Return BoundaryLoops().Select(Function(l) l.Select(Function(i) _points(i)).ToList()).ToList()
+        End Function
+
+        ''' <summary>A flat surface closing the boundary loop; Nothing when the loop cannot be covered.</summary>
+        Public Shared Function meshBoundaryPath(boundary As List(Of Point3)) As Mesh
+            If boundary Is Nothing OrElse boundary.Count < 3 Then Return Nothing
+            Try
+                Return createConcaveSuface(boundary)
+            Catch ex As ArgumentException
+                Return Nothing
+            End Try
+        End Function
+
         ''' <summary>The loops of edges that only one triangle uses, each in the direction its triangle runs.</summary>
         Public Function BoundaryLoops() As List(Of List(Of Integer))
             Dim edgeCount As New Dictionary(Of Tuple(Of Integer, Integer), Integer)

@@ -91,6 +91,11 @@ Namespace Common.Math.Geometry
             Return New Point3(X, Y, Z)
         End Function
 
+        ''' <summary>Me - p.</summary>
+        Public Function Minus(p As Point3) As Vector3
+            Return Me - p
+        End Function
+
         ''' <summary>Whether the two points have the same coordinates.</summary>
         Public Function EqualValue(p As Point3) As Boolean
             Return p IsNot Nothing AndAlso p.X = X AndAlso p.Y = Y AndAlso p.Z = Z
