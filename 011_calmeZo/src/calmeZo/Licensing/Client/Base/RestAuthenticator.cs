@@ -14,6 +14,11 @@ namespace calmeZo.Licensing.Client.Base
     {
         private readonly ILogger _logger;
 
+        public RestAuthenticator(ILogger logger)
+        {
+            _logger = logger;
+        }
+
         public Certificate Authentication { get; set; }
 
         public void Authenticate(IRestClient client, IRestRequest request)

@@ -15,6 +15,12 @@ namespace calmeZo.Licensing.Client.Services
     {
         private readonly ILicenseDbContext _db;
         private readonly ILogger _logger;
+
+        public CertificateService(ILicenseDbContext db, ILogger logger)
+        {
+            _db = db;
+            _logger = logger;
+        }
         
         public async Task<Certificate> CurrentActivationAsync()
         {

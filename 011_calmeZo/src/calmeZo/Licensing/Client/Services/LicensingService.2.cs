@@ -24,14 +24,14 @@ public partial class LicensingService : ILicensingService, IDisposable
     {
         // Materialized once because the list is filtered several times below.
         var certificates = (await certificateService.GetStoredLicensesAsync()).ToList();
-        if (!await IsAnalyzerAvailable())
+        if (!await IsAnalyzerAvailableAsync())
         {
             return;
         }
 
         // A combined designer and analyzer licence is not checked in here; the designer licence is
         // checked out instead.
-        if (await HasDesignerAnalyzerLicense())
+        if (await HasDesignerAnalyzerLicenseAsync())
         {
             logger.Information("Designer and analyzer license present, checking out designer license.");
             await CheckOutDesignerAsync();
@@ -82,7 +82,7 @@ public partial class LicensingService : ILicensingService, IDisposable
         }
 
         // Refresh runs even when the server is offline and nothing was checked in.
-        await RefreshLicensesAsync();
+        await LoadStoredLicensesAsync();
     }
 
     public void Dispose() => certificateService?.Dispose();

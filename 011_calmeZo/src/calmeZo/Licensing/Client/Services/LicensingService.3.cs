@@ -54,7 +54,7 @@ namespace calmeZo.Licensing.Client.Services
             {
                 // A designer request is made only when IsDesignerAvailable reports false; an
                 // analyzer checkout above may already have supplied a combined license.
-                var designerAvailable = await IsDesignerAvailable();
+                var designerAvailable = await HasAnalyzerOrDesignerOnlyLicenseAsync();
                 if (!designerAvailable)
                 {
                     await CheckOutDesignerAsync();
@@ -85,16 +85,16 @@ namespace calmeZo.Licensing.Client.Services
             }
             var licenseModules = new LicenseModules
             {
-                DesignerModule = DesignerModule.NotLicensed,
-                AnalyzerModule = AnalyzerModule.Licensed
+                DesignerModule = DesignerModule.None,
+                AnalyzerModule = AnalyzerModule.AnalyzerModule
             };
             // Asking for designer and analyzer together only when no designer-only license exists;
             // otherwise only the analyzer is requested.
             if (!certificates.DesignerOnlyLicenses().Any())
             {
-                licenseModules.DesignerModule = DesignerModule.Licensed;
+                licenseModules.DesignerModule = DesignerModule.DesignerModule;
             }
-            await CheckLicenseModulesAsync(licenseModules, false);
+            await CheckoutLicensesAsync(licenseModules, false);
 
             // Storage is read again because the request may have added a combined license; the
             // earlier list is stale.
@@ -125,12 +125,12 @@ namespace calmeZo.Licensing.Client.Services
             }
             var licenseModules = new LicenseModules
             {
-                DesignerModule = DesignerModule.Licensed,
-                AnalyzerModule = AnalyzerModule.NotLicensed
+                DesignerModule = DesignerModule.DesignerModule,
+                AnalyzerModule = AnalyzerModule.None
             };
             // The second argument tells the request whether a combined designer/analyzer license
             // is already stored.
-            await CheckLicenseModulesAsync(licenseModules, certificates.DesignerAnalyzerLicenses().Any());
+            await CheckoutLicensesAsync(licenseModules, certificates.DesignerAnalyzerLicenses().Any());
         }
 
         #endregion

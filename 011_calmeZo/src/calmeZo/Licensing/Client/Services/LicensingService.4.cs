@@ -1,7 +1,6 @@
 using Serilog;
 using calmeZo.Licensing.Client.Base;
 using calmeZo.Licensing.Client.Services.Interfaces;
-using calmeZo.Licensing.Client.Data.Services.Interfaces;
 using calmeZo.Licensing.Common.Base;
 using calmeZo.Licensing.Common.Extensions;
 using calmeZo.Licensing.Common.Models;
@@ -58,7 +57,7 @@ namespace calmeZo.Licensing.Client.Services
                 }
 
                 //Check if Web Service is up and running
-                if (await CheckWebServerStatusAsync() != WebServerStatus.Running)
+                if (await CheckWebServerStatusAsync() != WebServerStatus.Online)
                 {
                     break;
                 }
@@ -96,7 +95,7 @@ namespace calmeZo.Licensing.Client.Services
                             }
                             else
                             {
-                                status = RegistrationStatus.RegisteredButServerIdError;
+                                status = RegistrationStatus.RegistrationMatchesDifferentServer;
                             }
                         }
                         break;
@@ -106,7 +105,7 @@ namespace calmeZo.Licensing.Client.Services
                         {
                             // The server reports a registration, but there is no local activation
                             // certificate to back it.
-                            status = RegistrationStatus.RegisteredButInvalidAccount;
+                            status = RegistrationStatus.Invalid;
                         }
                         else if (status == RegistrationStatus.Registered && licenseCertificate != null)
                         {
@@ -115,7 +114,7 @@ namespace calmeZo.Licensing.Client.Services
                             // answering.
                             if (licenseCertificate.SigningCertificate != output2.GetCertificateInformation().Id)
                             {
-                                status = RegistrationStatus.RegisteredButServerIdError;
+                                status = RegistrationStatus.RegistrationMatchesDifferentServer;
                             }
                         }
                         break;
@@ -125,7 +124,7 @@ namespace calmeZo.Licensing.Client.Services
                         break;
 
                     default:
-                        status = RegistrationStatus.Unknown;
+                        status = RegistrationStatus.Error;
                         break;
                 }
                 break;
@@ -150,7 +149,7 @@ namespace calmeZo.Licensing.Client.Services
                 }
                 // The refresh runs even when the checkout returned nothing, so the in-memory
                 // licenses always match what is stored.
-                await RefreshLicensesAsync();
+                await LoadStoredLicensesAsync();
                 break;
             }
         }
@@ -160,7 +159,7 @@ namespace calmeZo.Licensing.Client.Services
         /// </summary>
         /// <param name="licenseModules"></param>
         /// <param name="excludeMixedLicenses"></param>
-        public async Task CheckoutLicensesAsync(LicenseModules licenseModules = LicenseModules.All, bool excludeMixedLicenses = false)
+        public async Task CheckoutLicensesAsync(LicenseModules licenseModules, bool excludeMixedLicenses = false)
         {
             while (true)
             {
@@ -180,7 +179,7 @@ namespace calmeZo.Licensing.Client.Services
                 }
 
                 // The refresh runs whether or not any pack was checked out.
-                await RefreshLicensesAsync();
+                await LoadStoredLicensesAsync();
                 break;
             }
         }
@@ -207,15 +206,15 @@ namespace calmeZo.Licensing.Client.Services
                 //Server responded, if database is available WebServer Status is Up and Running(not necessarily Activation Status)
                 if (health != null && health.Status != ActivationStatus.NotActivated)
                 {
-                    return WebServerStatus.Running;
+                    return WebServerStatus.Online;
                 }
                 else
                 {
-                    return WebServerStatus.Down;
+                    return WebServerStatus.Offline;
                 }
             }
 
-            return WebServerStatus.Down;
+            return WebServerStatus.Offline;
         }
     }
 }

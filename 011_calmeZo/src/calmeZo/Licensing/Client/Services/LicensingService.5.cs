@@ -18,7 +18,7 @@ public partial class LicensingService : ILicensingService, IDisposable
     #region 
 
     public async Task<HealthCheck> GetServerHealthAsync()
-        => await _webServerService.CheckHealthSafeAsync();
+        => await GetHealthCheckAsync();
 
     public async Task<ICollection<string>> GetArchivedLogsAsync()
     {
@@ -72,9 +72,9 @@ public partial class LicensingService : ILicensingService, IDisposable
     /// </summary>
     private async Task<IEnumerable<Certificate>> RetrieveLicensesAsync()
     {
-        RegistrationStatus registrationStatus = await CheckRegistrationStatusAsync();
+        RegistrationStatus registrationStatus = await CheckRegistrationAsync();
         if (registrationStatus == RegistrationStatus.Invalid
-            || registrationStatus == RegistrationStatus.UnRegistered)
+            || registrationStatus == RegistrationStatus.NotRegistered)
         {
             logger.Information($"{EnumExtensions.GetDescription(registrationStatus)}. calmeZo.Licensing     .");
             logger.Information("  List .");
@@ -87,7 +87,7 @@ public partial class LicensingService : ILicensingService, IDisposable
         WebServerStatus webServerStatus = await CheckWebServerStatusAsync();
         List<Certificate> temporarilyCertificates = [];
 
-        if (webServerStatus == WebServerStatus.Connected)
+        if (webServerStatus == WebServerStatus.Online)
         {
             logger.Information("calmeZo.Licensing      ...");
             LicenseResponseDto? response = await apiService.RetrieveAvailableLicensesAsync();

@@ -10,7 +10,6 @@ namespace calmeZo.Licensing.Client.Services
     using System.Timers;
     using calmeZo.Licensing.Api.Models;
     using calmeZo.Licensing.Client.Data;
-    using calmeZo.Licensing.Client.Data.Models.DB;
     using calmeZo.Licensing.Client.Services.Interfaces;
     using calmeZo.Licensing.Common.Base;
     using calmeZo.Licensing.Common.Extensions;
@@ -38,7 +37,7 @@ namespace calmeZo.Licensing.Client.Services
             logger.Debug(nameof(GetHealthCheckAsync), LogType.ServiceClient, result);
             if (result == null) return null;
 
-            if (result.Status == ActivationStatus.Online) return result;
+            if (result.Status == ActivationStatus.Activated) return result;
 
             return null;
         }

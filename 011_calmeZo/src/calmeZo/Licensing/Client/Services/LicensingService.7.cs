@@ -21,7 +21,7 @@ namespace calmeZo.Licensing.Client.Services
         {
             var count = 0;
 
-            var certificates = await GetCertificatesAsync();
+            var certificates = await RetrieveLicensesAsync();
             foreach (var certificate in certificates)
             {
                 var certInformation = certificate.GetCertificateInformation();
@@ -65,7 +65,7 @@ namespace calmeZo.Licensing.Client.Services
         /// </summary>
         public async Task ProcessCertificatesAsync()
         {
-            var certificates = await GetCertificatesAsync();
+            var certificates = await RetrieveLicensesAsync();
             foreach (var certificate in certificates)
             {
                 var certInformation = certificate.GetCertificateInformation();
@@ -154,7 +154,7 @@ namespace calmeZo.Licensing.Client.Services
                 // The stored copy is deleted before validation, so the license is left unstored if
                 // validation does not put it back.
                 await certificateService.DeleteAsync(license.CertificateId);
-                await ValidateCertificateAsync(license);
+                await CheckoutLicenseAsync(license);
             }
         }
     }  

@@ -22,11 +22,11 @@ namespace calmeZo.Licensing.Client.Services
 
         private async Task RegistrationCheckAsync()
         {
-            var status = await CheckRegistrationStatusAsync();
+            var status = await CheckRegistrationAsync();
             if (status == RegistrationStatus.Registered)
             {
                 var webServerStatus = await CheckWebServerStatusAsync();
-                if (webServerStatus == WebServerStatus.ReachBilling)
+                if (webServerStatus == WebServerStatus.Online)
                 {
                     await apiService.UnRegisterAsync();
                 }
@@ -37,7 +37,7 @@ namespace calmeZo.Licensing.Client.Services
             await certificateService.DeleteAllAsync();
             // Status is read again after deletion, so the log reflects the state after cleanup,
             // not the earlier check.
-            status = await CheckRegistrationStatusAsync();
+            status = await CheckRegistrationAsync();
 
             // Still registered after deleting every stored license counts as an error.
             if (status == RegistrationStatus.Registered)

@@ -26,5 +26,7 @@ namespace calmeZo.Licensing.Common.Extensions
     ServerInformation = 13, // 0x0000000D
     Ssl = 15, // 0x0000000F
     calmeZoRegistrationAuthorityRoot = 17,
+    List = 19,
+    Creation = 21,
   }
 }

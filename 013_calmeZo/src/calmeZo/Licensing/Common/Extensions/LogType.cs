@@ -11,5 +11,7 @@ namespace calmeZo.Licensing.Common.Extensions
     Enum = 3,
     Primitive = 4,
     Json = 5,
+    Server = 6,
+    ServiceClient = 7,
   }
 }

@@ -3,8 +3,8 @@ using System.ComponentModel;
 namespace calmeZo.Licensing.Common.Extensions
 {
   /// <summary>
-  /// NotRegistered is zero; RegistrationMatchesDifferentServer is 5, the last of six implicit
-  /// values.
+  /// NotRegistered is zero; RegistrationMatchesDifferentServer is 5, and the values after it
+  /// follow on implicitly.
   /// </summary>
   public enum RegistrationStatus
   {
@@ -20,5 +20,11 @@ namespace calmeZo.Licensing.Common.Extensions
     Error,
     [Description("Registration Matches Different Server")]
     RegistrationMatchesDifferentServer, // 0x00000005
+    [Description("Registration Expired")]
+    RegistrationExpired,
+    [Description("New Registration")]
+    New,
+    [Description("Registration Updated")]
+    Updated,
   }
 }

@@ -150,6 +150,14 @@ public static class CertificateModule
     }
 
     ///<summary>
+    /// Whether the certificate carries its private key (the member was not among the sources).
+    ///</summary>
+    public static bool HasPrivateKey(this Certificate certificate)
+    {
+        return GetX509Certificate2(certificate)?.HasPrivateKey == true;
+    }
+
+    ///<summary>
     /// Checks if the given Certificate object is currently valid.
     ///</summary>
     ///<param name="certificate">The Certificate object to check.</param>

@@ -1,0 +1,30 @@
+using System;
+using System.Threading.Tasks;
+using calmeZo.Licensing.Api.Models;
+using calmeZo.Licensing.Common.Extensions;
+using calmeZo.Licensing.Common.Models;
+
+namespace calmeZo.Licensing.Client.Services.Interfaces
+{
+    /// <summary>
+    /// The licensing client as the program uses it (the interface was not among the sources; its
+    /// members are the jobs the program asks of it: server health and status, registration,
+    /// checkout and the modules available).
+    /// </summary>
+    public interface ILicensingService : IDisposable
+    {
+        Task<HealthCheck> CheckServerHealthAsync(string serverName, int port);
+
+        Task<HealthCheck> GetHealthCheckAsync();
+
+        Task<WebServerStatus> CheckWebServerStatusAsync();
+
+        Task<RegistrationStatus> CheckRegistrationAsync();
+
+        Task CheckOutAsync(LicenseModules licenseModules);
+
+        Task<bool> IsAnalyzerAvailableAsync();
+
+        Task<bool> HasAnalyzerOrDesignerOnlyLicenseAsync();
+    }
+}
