@@ -8,6 +8,12 @@ Namespace Stroma.Grid
 Public Class AfterEditEventArgs
    Inherits EventArgs
 
+   Public Sub New(ByVal value As Object, ByVal item As Object, ByVal dataItem As String)
+      mValue = value
+      mItem = item
+      mDataItem = dataItem
+   End Sub
+
    Public ReadOnly Property Value() As Object
       Get
          Return mValue

@@ -8,6 +8,12 @@ Namespace Stroma.Grid
 Public Class BeforeEditEventArgs
    Inherits EventArgs
 
+   Public Sub New(ByVal item As Object, ByVal dataItem As String, ByVal value As Object)
+      mItem = item
+      mDataItem = dataItem
+      mValue = value
+   End Sub
+
    Public ReadOnly Property Item() As Object
       Get
          Return mItem

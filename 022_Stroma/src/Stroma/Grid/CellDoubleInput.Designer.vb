@@ -1,4 +1,5 @@
 Namespace Stroma.Grid
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class CellDoubleInput
     Inherits System.Windows.Forms.UserControl
 

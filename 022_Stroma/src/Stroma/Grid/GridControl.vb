@@ -377,7 +377,7 @@ Partial Public Class GridControl
 	''' selected again once and then cleared, and that pass returns early without raising
 	''' SelectionChanged to subscribers.
 	''' </summary>
-	Private Sub UU_UnitGrid1_SelectionChanged(sender As Object, e As EventArgs)
+	Private Sub UU_UnitGrid1_SelectionChanged(sender As Object, e As EventArgs) Handles UU_UnitGrid1.SelectionChanged
 		If _selectedItemToRestore IsNot Nothing Then
 			SelectElement(_selectedItemToRestore)
 			_selectedItemToRestore = Nothing
@@ -558,7 +558,7 @@ Partial Public Class GridControl
 	End Sub
 
 	Public Sub AddNumericBindingColumn(description As String, propertyName As String, roundingProvider As Rounding, editable As Boolean, spring As Boolean, headerAlignment As System.Drawing.StringAlignment, columnAlignment As System.Drawing.StringAlignment, NaNValue As String)
-		Dim newColumn As RoundingGridColumn = UU_UnitGrid1.AddRoundingColumn(description, propertyName, roundingProvider)
+		Dim newColumn As RoundingColumn = UU_UnitGrid1.AddRoundingColumn(description, propertyName, roundingProvider)
 
 		newColumn.AllowEdit = editable
 		If spring Then
@@ -682,7 +682,7 @@ Partial Public Class GridControl
 	End Sub
 
 	Public Sub AddSelectionColumn(description As String, propertyName As String, values As Tuple(Of String, Object)(), spring As Boolean, headerAlignment As System.Drawing.StringAlignment, columnAlignment As System.Drawing.StringAlignment)
-		Dim newColumn As ChoiceGridColumn = UU_UnitGrid1.AddChoiceColumn(description, propertyName, values)
+		Dim newColumn As ChoiceColumn = UU_UnitGrid1.AddChoiceColumn(description, propertyName, values)
 		If spring Then
 			newColumn.AutoSizeMode = ColumnAutoSizeMode.Fill
 		End If
@@ -1032,7 +1032,7 @@ Partial Public Class GridControl
 				If TypeOf (e.GridCell.Value) Is String AndAlso System.String.Compare(CStr(e.GridCell.Value), "NaN", True) = 0 Then
 					customUIRaisedEvent.Value = "---"
 				ElseIf e.GridCell.Value Is Nothing Then
-					Dim roundingCol As RoundingGridColumn = TryCast(e.GridCell.GridColumn, RoundingGridColumn)
+					Dim roundingCol As RoundingColumn = TryCast(e.GridCell.GridColumn, RoundingColumn)
 
 					If roundingCol IsNot Nothing Then
 						customUIRaisedEvent.Value = roundingCol.GetNullValue()
@@ -1101,10 +1101,10 @@ Partial Public Class GridControl
 	End Sub
 
 	''' <summary>
-	''' The reported Checked value is read from e.GridPanel, while BoundObject is e.Item.
+	''' The reported Checked value is the checked item's, and BoundObject is e.Item.
 	''' </summary>
-	Private Sub UU_UnitGrid1_AfterCheck(sender As Object, e As GridAfterCheckEventArgs)
-		RaiseEvent CheckChanged(Me, New CheckChangeEventArgs(e.Item, e.GridPanel.Checked))
+	Private Sub UU_UnitGrid1_AfterCheck(sender As Object, e As GridAfterCheckEventArgs) Handles UU_UnitGrid1.AfterCheck
+		RaiseEvent CheckChanged(Me, New CheckChangeEventArgs(e.Item, e.Item.Checked))
 	End Sub
 
 #End Region

@@ -7,6 +7,11 @@ Friend Class AngleGridColumn
 
 Private mangleAngles As Boolean
 
+Public Sub New(ByVal caption As String, ByVal angleConverter As UUBase.Common.Math.IAngleConverter)
+   MyBase.New(caption)
+   m_AngleDataConverter = angleConverter
+End Sub
+
 Public Function GetAngleConverter() As UUBase.Common.Math.IAngleConverter
   Return m_AngleDataConverter
 End Function

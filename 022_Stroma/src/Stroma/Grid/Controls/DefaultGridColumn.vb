@@ -7,5 +7,9 @@ Namespace Stroma.Grid.Controls
 Friend Class DefaultGridColumn
    Inherits GridColumn
 
+   Public Sub New(ByVal caption As String)
+      MyBase.New(caption)
+   End Sub
+
 End Class
 End Namespace

@@ -76,7 +76,7 @@ Namespace Stroma.Grid.Controls
       hotRowRectangle.Offset(-HScrollOffset, -VScrollOffset)
       Me.Invalidate(hotRowRectangle)
     End Sub
-    Private Sub HandleDataError(ByVal sender As Object, ByVal e As DevComponents.DotNetBar.SuperGrid.GridDataErrorEventArgs)
+    Private Sub HandleDataError(ByVal sender As Object, ByVal e As DevComponents.DotNetBar.SuperGrid.GridDataErrorEventArgs) Handles Me.DataError
       ' Only a FormatException wrapped as the inner exception, or a direct
       ' ArgumentOutOfRangeException, is absorbed. Any other error, including a Nothing exception,
       ' is rethrown with the original as its inner exception.
@@ -90,7 +90,7 @@ Namespace Stroma.Grid.Controls
 
     '------------ Protected Methods -----------------
 #Region "Protected Methods"
-    Protected Overridable Sub OnBeforeEdit(ByVal sender As Object, ByVal e As DevComponents.DotNetBar.SuperGrid.GridEditEventArgs)
+    Protected Overridable Sub OnBeforeEdit(ByVal sender As Object, ByVal e As DevComponents.DotNetBar.SuperGrid.GridEditEventArgs) Handles Me.BeginEdit
       ' The grid-wide AllowEdit setting overrides each column's own AllowEdit, so no cell can be
       ' edited while it is False.
       If Not Me.AllowEdit Then
@@ -104,7 +104,7 @@ Namespace Stroma.Grid.Controls
         e.EditControl.EditorValue = e.GridCell.FormattedValue
       End If
     End Sub
-    Protected Overridable Sub OnAfterEdit(ByVal sender As Object, ByVal e As DevComponents.DotNetBar.SuperGrid.GridEditEventArgs)
+    Protected Overridable Sub OnAfterEdit(ByVal sender As Object, ByVal e As DevComponents.DotNetBar.SuperGrid.GridEditEventArgs) Handles Me.EndEdit
       Dim column As AngleGridColumn
       Dim editString As String
       Dim value As Double
@@ -466,6 +466,13 @@ Namespace Stroma.Grid
     '------------ Constructor -----------------
     Shared Sub New()
       System.ComponentModel.LicenseManager.Validate(GetType(ValueFormattingEventArgs))
+    End Sub
+    Public Sub New(ByVal value As Object, ByVal dataItem As Object, ByVal dataPropertyName As String, ByVal columnDescription As String, ByVal rowIndex As Integer)
+      _Value = value
+      _DataItem = dataItem
+      _DataPropertyName = dataPropertyName
+      _ColumnDescription = columnDescription
+      _RowIndex = rowIndex
     End Sub
 
     '------------ Read-only properties -----------------
