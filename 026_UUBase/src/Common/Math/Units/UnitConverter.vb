@@ -128,8 +128,11 @@ Namespace Common.Math.Units
             Return UnitDefinition.Convert(value, _table, CheckedIndex(fromIndex), CheckedIndex(toIndex))
         End Function
 
+        ''' <summary>A converter of the same units and indices, without the handlers of this one.</summary>
         Public Overridable Function Clone() As Object Implements ICloneable.Clone
-            Return MemberwiseClone()
+            Dim c = CType(MemberwiseClone(), UnitConverter)
+            c.ConversionDispResetEvent = Nothing
+            Return c
         End Function
 
         ''' <summary>Writes the converter's type and its two indices.</summary>
