@@ -33,7 +33,7 @@ namespace Tests.Licensing
             _server.Dispose();
         }
 
-        private static ApiService Client() => new ApiService(null, LogManager.GetLogger<ApiTests>());
+        private static ApiService Client() => new ApiService(null, LogManager.GetLogger("Licensing"));
 
         [Fact]
         public async Task TheServerRefusesTheClientsRegistration()

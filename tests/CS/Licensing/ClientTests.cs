@@ -27,7 +27,7 @@ namespace Tests.Licensing
             Settings.Instance.LicensingUrl = "localhost";
             Settings.Instance.LicensingIp = "localhost";
             Settings.Instance.ApiPort = _server.Port;
-            var logger = LogManager.GetLogger<ClientTests>();
+            var logger = LogManager.GetLogger("Licensing");
             _service = new LicensingService(new CertificateService(null, logger), new ApiService(new RestAuthenticator(logger), logger), logger);
         }
 
