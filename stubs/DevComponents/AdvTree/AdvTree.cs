@@ -167,12 +167,28 @@ namespace DevComponents.AdvTree
             FillNode(Nodes[index], list[index], Members);
         }
 
-        private static void FillNode(Node node, object item, string[] members)
+        /// <summary>When set, each bound value passes through Format before it is shown.</summary>
+        public bool FormattingEnabled { get; set; }
+
+        public event DotNetBar.Controls.TreeConvertEventHandler Format;
+
+        private void FillNode(Node node, object item, string[] members)
         {
-            if (members.Length == 0) { node.Text = Convert.ToString(item); return; }
+            if (members.Length == 0) { node.Text = FormatValue(item); return; }
             var props = TypeDescriptor.GetProperties(item);
             for (int i = 0; i < members.Length && i < node.Cells.Count; i++)
-                node.Cells[i].Text = Convert.ToString(props.Find(members[i], true)?.GetValue(item));
+                node.Cells[i].Text = FormatValue(props.Find(members[i], true)?.GetValue(item));
+        }
+
+        private string FormatValue(object value)
+        {
+            if (FormattingEnabled && Format != null)
+            {
+                var e = new DotNetBar.Controls.TreeConvertEventArgs(value, typeof(string));
+                Format(this, e);
+                value = e.Value;
+            }
+            return Convert.ToString(value);
         }
 
         /// <summary>The node under the mouse and its cell under the mouse.</summary>

@@ -93,3 +93,14 @@ namespace DevComponents.AdvTree
         public const string TreeBackgroundKey = "TreeBackground";
     }
 }
+
+namespace DevComponents.DotNetBar.Controls
+{
+    public delegate void TreeConvertEventHandler(object sender, TreeConvertEventArgs e);
+
+    /// <summary>A bound value on its way to a node's text; the handler may replace Value.</summary>
+    public class TreeConvertEventArgs : System.Windows.Forms.ConvertEventArgs
+    {
+        public TreeConvertEventArgs(object value, System.Type desiredType) : base(value, desiredType) { }
+    }
+}
