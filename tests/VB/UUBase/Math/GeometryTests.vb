@@ -77,6 +77,7 @@ Namespace UUBase.Math
             Dim turned = Vector3.Up.Rotate(System.Math.PI / 2, Vector3.North)
             Near(-1, turned.X)
             Near(3 * System.Math.PI / 2, Vector3.SignedAngle(Vector3.North, Vector3.East, Vector3.Up))
+            Near(System.Math.PI / 6, Global.UUBase.AngleBetween.Vector_Plane(Vector3.CreateNormalVector(0, System.Math.PI / 6), New Plane3(Point3.Origin, Vector3.Up)))
         End Sub
 
         <Fact>
