@@ -71,7 +71,7 @@ Namespace Stroma
         End Sub
 
         <Fact>
-        Public Sub SelectingAnItemRaisesSelectionChanged()
+        Public Sub SelectingAndCheckingRowsRaiseTheirEvents()
             Dim items As New List(Of Item) From {New Item With {.Name = "a"}, New Item With {.Name = "b"}}
             Dim grid = MakeGrid(items)
             Dim raised = 0
@@ -79,6 +79,12 @@ Namespace Stroma
             grid.SelectElement(items(1))
             Assert.True(raised > 0)
             Assert.Equal(New Object() {items(1)}, grid.SelectedElements)
+            Dim checks As New List(Of Boolean)
+            AddHandler grid.CheckChanged, Sub(s, e) checks.Add(e.Checked)
+            grid.ShowCheckBoxes = True
+            grid.setCheckState(items(0), CheckState.Checked)
+            Assert.Equal(CheckState.Checked, grid.getCheckState(items(0)))
+            Assert.Equal({True}, checks)
         End Sub
 
     End Class
