@@ -55,6 +55,18 @@ Namespace IREDES.Core
         End Sub
 
         ''' <summary>
+        ''' The plan of the ring for the drill, with the ring's transformation to the drill's
+        ''' coordinate system.
+        ''' </summary>
+        Public Sub New(ring As Ring, drill As Drill, coordinateSystemConvention As CoordinateSystemConvention)
+            Me.Ring = ring
+            Me.TransformationMatrix = ring.GetTransform()
+            Me.EquipmentManufacturer = drill.Manufacturer
+            Me.EquipmentType = drill.Name
+            Me.CoordinateSystem = coordinateSystemConvention
+        End Sub
+
+        ''' <summary>
         ''' A class to represent the site option data
         ''' </summary>
         Public Structure sSiteOptionData

@@ -14,6 +14,18 @@ Public Class DRTunLine
     Public Property TunnelContourRightWidth As Double
 
     ''' <summary>
+    ''' The ring origins are written as they stand, so the plan starts with the identity
+    ''' transformation.
+    ''' </summary>
+    Public Sub New(stope As Stope, tunnelContourName As String, tunnelContourLeftWidth As Double, tunnelContourRightWidth As Double)
+        Me.Stope = stope
+        Me.TunnelContourName = tunnelContourName
+        Me.TunnelContourLeftWidth = tunnelContourLeftWidth
+        Me.TunnelContourRightWidth = tunnelContourRightWidth
+        Me.TransformationMatrix = UUBase.Matrix4.Identity.Rows
+    End Sub
+
+    ''' <summary>
     ''' This builds a single Ring element with Origin, Normal and Shape. Coordinates and heights are
     ''' rounded with roundingMode, and the shape name is written exactly as given.
     ''' </summary>

@@ -60,6 +60,16 @@ Namespace IREDES.Core
         End Set
     End Property
 
+    Public Sub New(manufacturer As String, name As String)
+        _Manufacturer = manufacturer
+        _Name = name
+    End Sub
+
+    Public Sub New(manufacturer As String, name As String, ringCoordinateConvention As Ring.Transformation)
+        Me.New(manufacturer, name)
+        _RingCoordinateConvention = ringCoordinateConvention
+    End Sub
+
 #Region "PROPERTY CHANGED"
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 

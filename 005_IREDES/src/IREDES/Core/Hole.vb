@@ -17,6 +17,16 @@ Namespace IREDES.Core
     Public Sub New()
     End Sub
 
+    Public Sub New(holeID As Integer, name As String, collar As Point3, toe As Point3, diameter As Double, surveyed As Boolean, pivot As Point3)
+        _HoleID = holeID
+        _Name = name
+        _Collar = collar
+        _Toe = toe
+        _Diameter = diameter
+        _Surveyed = surveyed
+        _Pivot = pivot
+    End Sub
+
 #Region "PROPERTIES"
     Public ReadOnly Property HoleID As Integer
         Get

@@ -10,7 +10,7 @@ Namespace IREDES.Core
     ''' </summary>
     Public Function transfrom(transformation As Double(,)) As Holes
         Dim result As New Holes
-        For Each item In Me
+        For Each item As Hole In Me
             result.Add(item.transform(transformation))
         Next
         Return result
@@ -23,7 +23,7 @@ Namespace IREDES.Core
         Dim changeToe As New Vector3(Rnd() * 0.2, Rnd() * 0.2, Rnd() * 0.2)
         Dim newHoles As New Holes
 
-        For Each item In Me
+        For Each item As Hole In Me
             newHoles.Add(New Hole(item.HoleID, item.Name, item.Collar + changeCollar, item.Toe + changeToe, item.Diameter, item.Surveyed, item.Pivot + changeCollar))
         Next
 

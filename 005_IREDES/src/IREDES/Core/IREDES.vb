@@ -10,6 +10,50 @@ Public NotInheritable Class IREDES
     Private Sub New()
     End Sub
 
+    ' The names, namespaces and fixed values of the quality report document.
+    Private Const DateDateTimeEncoding As String = "yyyy-MM-dd'T'HH:mm:ss'Z'"
+    Private Const XMLVersion As String = "1.0"
+    Private Const XMLencoding As String = "utf-8"
+    Private Const Main_XMLns As String = "IREDES"
+    Private Const IREDES_XMLns As String = "http://www.w3.org/2000/xmlns/"
+    Private Const IREDES_XMLns_prefix As String = "uu"
+    Private Const IREDES_UUData_XMLns As String = "UUData"
+    Private Const IREDES_CRC32_formating As String = "X8"
+    Private Const Header_XName As String = "DRPQual"
+    Private Const Document As String = "Document"
+    Private Const CreationDate As String = "CreationDate"
+    Private Const Revision As String = "Revision"
+    Private Const StandardRevisionType As String = "1.0"
+    Private Const Equipment As String = "Equipment"
+    Private Const Manufacturer As String = "Manufacturer"
+    Private Const Model As String = "Model"
+    Private Const Header As String = "Header"
+    Private Const Digitization As String = "Digitization"
+    Private Const Timing As String = "Timing"
+    Private Const DocData As String = "DocData"
+    Private Const IntegritySrc As String = "IntegritySrc"
+    Private Const IntegritySrcType As String = "IntegritySrcType"
+    Private Const IntegritySrcString As String = "IntegritySrcString"
+    Private Const UUData As String = "UUData"
+    Private Const Type As String = "Type"
+    Private Const DataCaptureType As String = "Planned"
+    Private Const Description As String = "Description"
+    Private Const StandardDescription As String = "Drill plan quality report"
+    Private Const ExportTimestamp As String = "ExportTimestamp"
+    Private Const DocComment As String = "DocComment"
+    Private Const DrillString As String = "DrillString"
+    Private Const Plan_name As String = "PlanName"
+    Private Const RowNo As String = "X3"
+    Private Const Holeno As String = "HoleNo"
+    Private Const HoleID As String = "HoleID"
+    Private Const Point As String = "Point"
+    Private Const Bottom As String = "Bottom"
+    Private Const IntegrityData As String = "IntegrityData"
+    Private Const DocTimestamp As String = "DocTimestamp"
+    Private Const IntegrityValue As String = "IntegrityValue"
+    Private Const IREDES_A_point_of_the_pattern_centrum_with_Z_1 As String = "A point of the pattern centrum with Z=1"
+    Private Const IREDES_A_point_of_the_drillstring_travel_path_with_Z_1 As String = "A point of the drillstring travel path with Z=1"
+
 
     Private Shared Function drp1_v04_document(Name As String, drill_manufacturer As String, drill As String, Transform As Double(,), holes As List(Of Hole), comment As String, coordinate_system As String) As XDocument
         ' Taken once so that CreationDate and DocTimestamp carry the same UTC time. The invariant
@@ -18,7 +62,7 @@ Public NotInheritable Class IREDES
 
         ' Coordinates and matrix entries are written at a 0.001 step, so 12.34567 is written as
         ' 12.346.
-        Dim Rounder = New Rounding(CType(3, Rounding.RoundingOptions), 0.001)
+        Dim Rounder = New Rounding(Rounding.RoundingOptions.NumberOfDigits, 0.001)
 
         ' While this stays False the DocData block becomes Nothing. XElement skips Nothing
         ' content, so Timing is written empty.

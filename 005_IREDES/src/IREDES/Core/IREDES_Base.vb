@@ -28,6 +28,19 @@ Namespace IREDES.Core
         Public MustOverride Function GetDocument() As XDocument
 
         ''' <summary>
+        ''' The namespaces, formats and declaration values of the documents the plans write.
+        ''' </summary>
+        Protected Shared ReadOnly IREDES_V2_02_Namespace As XNamespace = "IREDES"
+        Protected Shared ReadOnly gml_namespace As XNamespace = "http://www.opengis.net/gml/3.2"
+        Protected Const CREATIONTIMEFORMAT As String = "yyyy-MM-dd'T'HH:mm:ss'Z'"
+        Protected Const namespace_empty As String = "IREDES"
+        Protected Const namespace_1 As String = "http://www.w3.org/2001/XMLSchema-instance"
+        Protected Const namespace_3 As String = "https://iredes.sharepoint.com/sites/Iredes/Standard/1.9.5.36.xsd"
+        Protected Const _tf As String = CREATIONTIMEFORMAT
+        Protected Const _version As String = "1.0"
+        Protected Const _encoding As String = "utf-8"
+
+        ''' <summary>
         ''' The Name of the Drill Plan
         ''' </summary>
         Public Property PlanName As String
@@ -109,7 +122,7 @@ Namespace IREDES.Core
         ''' <param name="EqPInfo"></param>
         ''' <param name="EqpName"></param>
         ''' <returns></returns>
-        Protected Function GenHeadTag(creation_date As String, DownwCompat As String, IRVersion As String, EqpManufact As String, EqpType As String, EqpModel As String, EqpSerNo As String, EqpSysVer As String, EqPInfo As String, EqpName As String) As XElement
+        Protected Function GenHeadTag(creation_date As String, DownwCompat As String, IRVersion As String, EqpManufact As String, EqpType As String, Optional EqpModel As String = "", Optional EqpSerNo As String = "", Optional EqpSysVer As String = "", Optional EqPInfo As String = "", Optional EqpName As String = "") As XElement
             ' Values are inserted exactly as given, with no validation or formatting.
             Return <Head
                        xmlns="IREDES">
@@ -146,14 +159,14 @@ Namespace IREDES.Core
         End Function
 
         Protected Function CoordinateSystemTag(transformation_matrix As Double(,), coordinate_system_convention As String, rounder As Rounding) As XElement
-            ' The default xmlns makes every unprefixed child, including vector and elt, part of
-            ' the IREDES namespace.
+            ' The default xmlns makes every unprefixed child part of the IREDES namespace; vector
+            ' and elt are built in the lambda, outside its scope, so vector repeats it.
             Return <xsi:ITransControl
                        xmlns="IREDES"
                        xmlns:xsi="http://www.w3.org/2001/XMLSchema-instance">
                        <BaseElements/>
                        <M0>
-                           <%= Enumerable.Range(0, 4).Select(Function(i) <vector>
+                           <%= Enumerable.Range(0, 4).Select(Function(i) <vector xmlns="IREDES">
                                                                              <elt><%= Round(transformation_matrix(0, i), rounder) %></elt>
                                                                              <elt><%= Round(transformation_matrix(1, i), rounder) %></elt>
                                                                              <elt><%= Round(transformation_matrix(2, i), rounder) %></elt>
@@ -240,9 +253,13 @@ Namespace IREDES.Core
         Public Enum DRPPLanVersion
             ''' <summary>
             ''' Each new version needs its own branch in GetDRPLan, because unmatched versions
-            ''' return Nothing.
+            ''' return Nothing. The callers' other names stand for the same version.
             ''' </summary>
             v1
+            One = v1
+            [Default] = v1
+            Version_2_Dot_0 = v1
+            DRP1_V04 = v1
         End Enum
 
         ''' <summary>

@@ -11,6 +11,13 @@ Namespace IREDES.Core
     Private _EndPoint As Point3
 #End Region
 
+    Public Sub New(lineID As Integer, startPoint As Point3, endPoint As Point3, nextLineID As Integer)
+        _LineID = lineID
+        _StartPoint = startPoint
+        _EndPoint = endPoint
+        _NextLineID = nextLineID
+    End Sub
+
 #Region "PROPERTIES"
     Public ReadOnly Property LineID As Integer
         Get

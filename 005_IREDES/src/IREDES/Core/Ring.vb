@@ -1,6 +1,6 @@
 Imports UUBase.Common.Math.Geometry
 Imports c = UUBase.Common.Shared
-Imports IREDES_Base
+Imports IREDES.Core.IREDES_Base
 Imports System.ComponentModel
 
 Namespace IREDES.Core
@@ -37,6 +37,40 @@ Namespace IREDES.Core
 
 
         Public Property TunnelOutLines As List(Of Line)
+
+        ''' <summary>
+        ''' A ring of the given plane, its holes and slot holes empty.
+        ''' </summary>
+        Public Sub New(name As String, ringPlane As Plane3, origin As Point3)
+            _Name = name
+            _RingPlane = ringPlane
+            _Origin = origin
+            _Holes = New Holes
+            _SlotHoles = New Holes
+            TunnelOutLines = New List(Of Line)
+            CalculateOrthoNormalBasisVectors()
+        End Sub
+
+        Public Sub New(name As String, normal As Vector3, origin As Point3)
+            Me.New(name, New Plane3(origin, normal), origin)
+        End Sub
+
+        ''' <summary>
+        ''' A ring of the same plane, origin, transformation, outlines and NAV points, with no holes.
+        ''' </summary>
+        Public Sub New(ring As Ring)
+            Me.New(ring.Name, ring.RingPlane, ring.Origin)
+            ReferenceLineIntersection = ring.ReferenceLineIntersection
+            UseReferenceLineIntersectionAsTransformationOrigin = ring.UseReferenceLineIntersectionAsTransformationOrigin
+            AlternateTransformationOrigin = ring.AlternateTransformationOrigin
+            UseAlternateTransformationOrigin = ring.UseAlternateTransformationOrigin
+            TransformationType = ring.TransformationType
+            TunnelOutLines = ring.TunnelOutLines
+            FrontNAVPoint = ring.FrontNAVPoint
+            BackNAVPoint = ring.BackNAVPoint
+            LeftNAVPoint = ring.LeftNAVPoint
+            RightNAVPoint = ring.RightNAVPoint
+        End Sub
 
         Public Property FrontNAVPoint As Point3
         Public Property BackNAVPoint As Point3

@@ -14,6 +14,11 @@ Namespace IREDES.Core
         Public ReadOnly Property Rings As List(Of Ring)
         Public Property Drill As Drill
 
+        Public Sub New(name As String)
+            _Name = name
+            _Rings = New List(Of Ring)
+        End Sub
+
     End Class
 
 End Namespace
