@@ -1,0 +1,110 @@
+Imports System.Runtime.CompilerServices
+
+Namespace Common.Core
+
+    ''' <summary>What the views ask of a hole by name of the module.</summary>
+    Public Module HoleExtensions
+
+        ''' <summary>What a hole's sorting angle is measured to.</summary>
+        Public Enum AngleWith
+            Collar
+            Toe
+            Origin
+        End Enum
+
+        <Extension>
+        Public Function CalculateRotationAngle(hole As Hole) As Double
+            Return hole.CalculateRotationAngle(False)
+        End Function
+
+        <Extension>
+        Public Function CalculateTiltAngle(hole As Hole) As Double
+            Return hole.CalculateTiltAngle()
+        End Function
+
+        <Extension>
+        Public Function GetId(hole As Hole) As String
+            Return If(hole Is Nothing, String.Empty, hole.Id)
+        End Function
+
+        <Extension>
+        Public Function isInBlast(hole As Hole) As Boolean
+            Return hole IsNot Nothing AndAlso hole.IsInBlast()
+        End Function
+
+        ''' <summary>Gives the target hole copies of the source hole's charges at the same distances from the
+        ''' collar (cut at the target's toe), replacing its own.</summary>
+        <Extension>
+        Public Sub CloneChargesOnTo(target As Hole, source As Hole)
+            If target Is Nothing OrElse source Is Nothing Then Return
+            target.Charges.Clear()
+            Dim targetLength = target.length()
+            For Each c In source.Charges.OrderBy(Function(x) x.From)
+                Dim f = c.From, t = System.Math.Min(c.To, targetLength)
+                If t - f <= 0.000001 Then Continue For
+                Dim copy = c.Clone(target)
+                target.Charges.Add(copy)
+                copy.SetRange(f, t)
+            Next
+        End Sub
+
+    End Module
+
+    Public Module ChargeExtensions
+
+        <Extension>
+        Public Function GetId(charge As Charge, withExplosive As Boolean) As String
+            Return If(charge Is Nothing, String.Empty, charge.GetId(withExplosive))
+        End Function
+
+        <Extension>
+        Public Function TryGetValidToe(charge As Charge, newToe As Double, ByRef alternative As Double, minimumLength As Double) As Boolean
+            Return charge.TryGetValidToe(newToe, alternative, minimumLength)
+        End Function
+
+    End Module
+
+    Public Module RingExtensions
+
+        <Extension>
+        Public Function CalculateStemmingVolume(ring As Ring) As Double
+            Return If(ring Is Nothing, 0.0, ring.CalculateStemmingVolume())
+        End Function
+
+        <Extension>
+        Public Function GetDetonatorCount(ring As Ring) As Integer
+            Return If(ring Is Nothing, 0, ring.GetDetonatorCount())
+        End Function
+
+    End Module
+
+    Public Module SlotExtensions
+
+        <Extension>
+        Public Function CalculateLengthDrilled(slot As Slot) As Double
+            Return If(slot Is Nothing, 0.0, slot.CalculateLengthDrilled())
+        End Function
+
+        <Extension>
+        Public Function CalculateMassOfExplosives(slot As Slot) As Double
+            Return If(slot Is Nothing, 0.0, slot.CalculateMassOfExplosives())
+        End Function
+
+        <Extension>
+        Public Function CalculateRingPlaneRotation(slot As Slot) As Double
+            Return If(slot Is Nothing, Double.NaN, slot.CalculateRingPlaneRotation())
+        End Function
+
+        <Extension>
+        Public Function ChargeCount(slot As Slot) As Integer
+            Return If(slot Is Nothing, 0, slot.ChargeCount())
+        End Function
+
+        <Extension>
+        Public Function PrimerCount(slot As Slot) As Integer
+            Return If(slot Is Nothing, 0, slot.PrimerCount())
+        End Function
+
+    End Module
+
+End Namespace
