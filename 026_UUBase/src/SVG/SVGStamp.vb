@@ -10,6 +10,8 @@ Namespace SVG
     Public Class SVGStamp
 
         Private ReadOnly _document As SvgDocument
+        ' The document painted in each colour it was drawn in, made on the first draw in that colour.
+        Private ReadOnly _coloured As New Dictionary(Of Integer, SvgDocument)
 
         Public Sub New(document As XDocument)
             _document = SvgDocument.FromSvg(Of SvgDocument)(document.ToString())
@@ -61,8 +63,12 @@ Namespace SVG
                 drawn = New SizeF(natural.Width * factor, natural.Height * factor)
             End If
 
-            Dim coloured = CType(_document.DeepCopy(), SvgDocument)
-            SetColor(coloured, color)
+            Dim coloured As SvgDocument = Nothing
+            If Not _coloured.TryGetValue(color.ToArgb(), coloured) Then
+                coloured = SvgDocument.FromSvg(Of SvgDocument)(XMLString)
+                SetColor(coloured, color)
+                _coloured(color.ToArgb()) = coloured
+            End If
             Dim state = g.Save()
             Try
                 g.TranslateTransform(center.X - drawn.Width / 2, center.Y - drawn.Height / 2)

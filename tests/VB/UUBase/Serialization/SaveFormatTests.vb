@@ -1,6 +1,7 @@
 Imports System.Drawing.Drawing2D
 Imports System.IO
 Imports Newtonsoft.Json
+Imports Svg
 Imports UUBase.Common.ObjectStyles
 Imports UUBase.Common.Serialization
 Imports UUBase.Common.String
@@ -71,6 +72,30 @@ Namespace UUBase.SaveFormat
                 stream.Position = 0
                 Assert.Throws(Of calmeZo.Utilities.Serialization.Binary.VersionReadNotSupportedException)(Function() New LineStyle2(stream))
             End Using
+        End Sub
+
+        <Fact>
+        Public Sub SymbolsLoadFromTheirFolderAndAreStampedInTheColourGiven()
+            Dim folder = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+            Directory.CreateDirectory(folder)
+            Try
+                IO.File.WriteAllText(Path.Combine(folder, "square.svg"),
+                    "<svg xmlns=""http://www.w3.org/2000/svg"" width=""10"" height=""10""><rect width=""10"" height=""10"" fill=""red""/></svg>")
+                IO.File.WriteAllText(Path.Combine(folder, "broken.svg"), "<svg")
+                Dim stamps = Global.UUBase.SVG.SVGFactory.LoadSVGFilesFromFolder(folder, True)
+                Assert.Single(stamps)
+
+                Using canvas As New Bitmap(40, 40), g = Graphics.FromImage(canvas)
+                    g.Clear(Color.White)
+                    stamps(0).Draw(g, New PointF(10, 10), Color.Blue, 10)
+                    Global.UUBase.SVG.SVGFactory.FromXmlString(New Svg.SvgDocument().GetXML()).Draw(g, New PointF(30, 30), Color.Green, 6)
+                    Assert.Equal(Color.Blue.ToArgb(), canvas.GetPixel(10, 10).ToArgb())
+                    Assert.Equal(Color.Green.ToArgb(), canvas.GetPixel(30, 30).ToArgb())
+                    Assert.Equal(Color.White.ToArgb(), canvas.GetPixel(20, 20).ToArgb())
+                End Using
+            Finally
+                Directory.Delete(folder, True)
+            End Try
         End Sub
 
     End Class
