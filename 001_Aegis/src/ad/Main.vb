@@ -24,6 +24,11 @@ Friend NotInheritable Class Main
     Private Sub New()
     End Sub
 
+    ' The program's entry point (the project's StartupObject).
+    Public Shared Sub Main()
+        Main2()
+    End Sub
+
     Private Shared ReadOnly Property _log As ILogger
         Get
             If _mainLogger Is Nothing Then
@@ -73,10 +78,10 @@ Friend NotInheritable Class Main
         If Not createdNew Then
             MessageBox.Show(My.Resources.UI_Strings.str_Another_instance_of_Aegis_is_already, My.Resources.UI_Strings.str_Aegis_Second_Instance_Warning)
 
-            ' Sends WM_SHOWAPP out before this copy quits. Nothing after this block runs for a
-            ' second instance.
-            NativeMethods.SendMessage(New IntPtr(&HFFFF),
-                NativeMethods.WM_SHOWAPP,
+            ' Posts the program's registered message to every top-level window before this copy
+            ' quits. Nothing after this block runs for a second instance.
+            NativeMethods.PostMessage(New IntPtr(&HFFFF),
+                NativeMethods.RegisteredMessage,
                 IntPtr.Zero,
                 IntPtr.Zero)
             ' There is no message loop yet, so it is the Return that ends this copy.

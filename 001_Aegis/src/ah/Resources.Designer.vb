@@ -4,11 +4,9 @@ Option Explicit On
 Imports Aegis
 Imports System
 
-Namespace Global.ah
+Namespace My.Resources
 
     Partial Friend Module Resources
-
-        Private resourceCulture As Global.System.Globalization.CultureInfo
 
         '''<summary>
         '''  Looks up a localized resource of type System.Drawing.Bitmap.

@@ -1,7 +1,7 @@
 Imports Aegis
-Namespace Global.ah
+Namespace My.Resources
 
-    Partial Friend Module az
+    Partial Friend Module Resources
 
         '<summary>
         '  Looks up a localized resource of type System.Drawing.Bitmap.

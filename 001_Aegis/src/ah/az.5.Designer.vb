@@ -4,8 +4,8 @@ Option Explicit On
 Imports Aegis
 Imports System
 
-Namespace Global.ah
-Partial Module az
+Namespace My.Resources
+Partial Module Resources
     
     '<summary>
     '  Looks up a localized resource of type System.Drawing.Bitmap.

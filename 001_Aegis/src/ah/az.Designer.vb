@@ -1,8 +1,6 @@
 Imports Aegis
-Namespace Global.ah
-Partial Friend Module az
-
-    Private ajh As Global.System.Globalization.CultureInfo
+Namespace My.Resources
+Partial Friend Module Resources
 
     '''<summary>
     '''  Looks up a localized resource of type System.Drawing.Bitmap.

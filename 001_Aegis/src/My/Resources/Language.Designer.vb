@@ -6,7 +6,7 @@ Namespace My.Resources
     <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "16.0.0.0"),  _
      Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
      Global.Microsoft.VisualBasic.HideModuleNameAttribute()>  _
-    Partial Friend Module Language
+    Partial Friend Module Resources
         
         Private resourceMan As Global.System.Resources.ResourceManager
         
@@ -19,7 +19,7 @@ Namespace My.Resources
         Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
             Get
                 If Object.ReferenceEquals(resourceMan, Nothing) Then
-                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("My.Resources.Language", GetType(Language).Assembly)
+                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("My.Resources.Language", GetType(Resources).Assembly)
                     resourceMan = temp
                 End If
                 Return resourceMan
@@ -37,7 +37,15 @@ Namespace My.Resources
             End Get
             Set
                 resourceCulture = value
+                ajh = value
             End Set
+        End Property
+
+        ' The pieces that look up their images through axee read this module's ResourceManager.
+        Private ReadOnly Property axee() As Global.System.Resources.ResourceManager
+            Get
+                Return ResourceManager
+            End Get
         End Property
         
         '''<summary>

@@ -6,9 +6,7 @@ Namespace My.Resources
     '''<summary>
     '''  A strongly-typed resource class, for looking up localized strings, etc.
     '''</summary>
-    Friend Module Resources
-        
-        Private resourceCulture As Global.System.Globalization.CultureInfo
+    Partial Friend Module Resources
         
         '''<summary>
         '''  Looks up a localized resource of type System.Drawing.Bitmap.

@@ -5,9 +5,7 @@ Imports System
 
 Namespace My.Resources
 
-    Friend Module Resources
-
-        Private resourceCulture As Global.System.Globalization.CultureInfo
+    Partial Friend Module Resources
 
         '''<summary>
         '''  Looks up a localized resource of type System.Drawing.Bitmap.

@@ -41,6 +41,7 @@ Namespace My.Resources
             End Get
             Set
                 resourceCulture = value
+                bzz = value
             End Set
         End Property
 

@@ -8,7 +8,7 @@ Namespace My.Resources
     '''<summary>
     '''  A strongly-typed resource class, for looking up localized strings, etc.
     '''</summary>
-    Partial Friend Module az
+    Partial Friend Module Resources
         
         Private ajh As Global.System.Globalization.CultureInfo
         
