@@ -24,6 +24,23 @@ Public NotInheritable Class ProjectConstants
         End Get
     End Property
 
+    ''' <summary>The culture that stands when no language preference is found.</summary>
+    Public Const DefaultCult As String = LocalizationHelper.DEFAULT_CULTURE
+
+    ''' <summary>The user's language preference (LocalizationHelper).</summary>
+    Public Shared ReadOnly Property DefaultLanguagePath As String
+        Get
+            Return Path.Combine(RoamingCalmeZoAegisFolderPath, "Language.txt")
+        End Get
+    End Property
+
+    ''' <summary>The language chosen when the program was installed, beside the program.</summary>
+    Public Shared ReadOnly Property InstalledLanguagePath As String
+        Get
+            Return Path.Combine(AppContext.BaseDirectory, "Language.txt")
+        End Get
+    End Property
+
     Public Shared ReadOnly Property AegisLogsFolderPath As String
         Get
             Return Path.GetFullPath(LogsFolderName)
