@@ -241,7 +241,7 @@ Namespace Common.Core
                 If Double.IsNaN(start) Then Return Double.NaN
                 Dim first = _primingPoints.Where(Function(p) p.PrimeTime = start).First()
                 Dim run = System.Math.Max(first.relativePosition, length - first.relativePosition)
-                Dim vod = If(_explosive Is Nothing, Double.NaN, _explosive.GetVOD(2 * _radius))
+                Dim vod = If(_explosive Is Nothing OrElse _explosive.VODParameters Is Nothing, Double.NaN, _explosive.GetVOD(2 * _radius))
                 Return If(vod > 0, start + run / vod, start)
             End Get
         End Property
@@ -260,6 +260,19 @@ Namespace Common.Core
         End Property
 
         Public Property Label As String = String.Empty
+
+        ''' <summary>The code of the kind of charge (the loading rule that made it).</summary>
+        Public Property ChargeTypeID As Integer
+
+        ''' <summary>The slot deck the charge is in, Nothing for a ring hole's charge.</summary>
+        <Browsable(False)>
+        Public Property SlotDeck As SlotDeck
+
+        ''' <summary>The charge's place counted from the hole's toe (0 the deepest), -1 outside a hole.</summary>
+        Public Function GetIndexFromHoleToeToHoleCollar() As Integer
+            If _hole Is Nothing Then Return -1
+            Return _hole.Charges.OrderByDescending(Function(c) c.To).ToList().IndexOf(Me)
+        End Function
 
         ''' <summary>"hole-n" (n counted from 1), or with the explosive's ID after it.</summary>
         Public Function GetId(withExplosive As Boolean) As String
@@ -337,7 +350,7 @@ Namespace Common.Core
         ''' <summary>A copy of the charge (and its priming points) for the given hole; it is not added to it.</summary>
         Public Function Clone(hole As Hole) As Charge
             Dim copy As New Charge(_polyline.Clone(), _explosive, _radius) With {
-                ._hole = hole, ._blastId = _blastId, ._sequence = _sequence, ._relativeSequence = _relativeSequence, .Label = Label}
+                ._hole = hole, ._blastId = _blastId, ._sequence = _sequence, ._relativeSequence = _relativeSequence, .Label = Label, .ChargeTypeID = ChargeTypeID}
             For Each p In _primingPoints
                 copy._primingPoints.Add(p.Clone(copy))
             Next

@@ -131,6 +131,7 @@ Namespace Common.Core
         Public Event ChargePropertyChanged(sender As Object, e As ObservableCollectionWithElementPropertyChanged(Of Charge).ElementPropertyChangedEventArgs)
         Public Event PrimingPointPropertyChanged(sender As Object, e As ObservableCollectionWithElementPropertyChanged(Of PrimingPoint).ElementPropertyChangedEventArgs)
         Public Event PrimingPointsCollectionChanged(sender As Object, e As NotifyCollectionChangedEventArgs)
+        Public Event ChargeCollectionChanged(sender As Object, e As NotifyCollectionChangedEventArgs)
         Public Event HoleSurveyed(sender As Object)
         Public Event SurveyedHolesRemoved(sender As Object)
 
@@ -152,7 +153,9 @@ Namespace Common.Core
                 AddHandler item.Charges.PrimingPointPropertyChanged, AddressOf OnPrimingPointPropertyChanged
                 AddHandler item.Charges.PrimingPointsCollectionChanged, AddressOf OnPrimingPointsCollectionChanged
                 AddHandler item.SurveyChanged, AddressOf OnSurveyChanged
+                AddHandler item.Charges.CollectionChanged, AddressOf OnChargeCollectionChanged
             Else
+                RemoveHandler item.Charges.CollectionChanged, AddressOf OnChargeCollectionChanged
                 RemoveHandler item.Charges.ElementPropertyChanged, AddressOf OnChargePropertyChanged
                 RemoveHandler item.Charges.PrimingPointPropertyChanged, AddressOf OnPrimingPointPropertyChanged
                 RemoveHandler item.Charges.PrimingPointsCollectionChanged, AddressOf OnPrimingPointsCollectionChanged
@@ -187,6 +190,58 @@ Namespace Common.Core
 
         Private Sub OnPrimingPointsCollectionChanged(sender As Object, e As NotifyCollectionChangedEventArgs)
             RaiseEvent PrimingPointsCollectionChanged(sender, e)
+        End Sub
+
+        Private Sub OnChargeCollectionChanged(sender As Object, e As NotifyCollectionChangedEventArgs)
+            RaiseEvent ChargeCollectionChanged(sender, e)
+        End Sub
+
+        Public Function CalculateLengthDrilled() As Double
+            Return Me.Sum(Function(h) h.length())
+        End Function
+
+        Public Function CalculateTotalChargeLength() As Double
+            Return Me.SelectMany(Function(h) h.Charges).Sum(Function(c) c.length)
+        End Function
+
+        Public Function CalculateMassOfExplosives() As Double
+            Return Me.SelectMany(Function(h) h.Charges).Sum(Function(c) c.mass)
+        End Function
+
+        ''' <summary>The volume of the uncharged length of the holes (m³).</summary>
+        Public Function CalculateStemmingVolume() As Double
+            Return Me.Sum(Function(h) System.Math.PI * h.Radius * h.Radius * System.Math.Max(0.0, h.length() - h.Charges.Sum(Function(c) c.length)))
+        End Function
+
+        ''' <summary>The names of the detonators the holes' priming points use.</summary>
+        Public Function GetUniqueDetonatorNames() As HashSet(Of String)
+            Return New HashSet(Of String)(Me.SelectMany(Function(h) h.GetPrimingPoints()).Where(Function(p) p.Detonator IsNot Nothing).Select(Function(p) p.Detonator.Name))
+        End Function
+
+        ''' <summary>
+        ''' The holes in the order they lie around the plane's origin: by the angle of their direction
+        ''' from the drill direction, counter-clockwise (DrillHoleDirection and Counterclockwise) or
+        ''' clockwise; the holes of the slot stay together at their mean angle, in their own order.
+        ''' </summary>
+        Public Function SortHolesByPosition(plane As UUBase.Common.Math.Geometry.Plane3, drillDirection As UUBase.Common.Math.Geometry.Vector3,
+                                            order As HoleSortOrderEnum.HoleSortOrderReference, slot As Slot) As List(Of Hole)
+            Dim slotAngle = If(slot Is Nothing OrElse slot.Holes.Count = 0, Double.NaN,
+                               slot.Holes.Average(Function(h) h.GetSortingAngle(plane, drillDirection, HoleExtensions.AngleWith.Origin)))
+            Dim keyed = Me.Select(Function(h, i) New With {
+                .Hole = h, .Index = i,
+                .Angle = If(slot IsNot Nothing AndAlso slot.Holes.Contains(h), slotAngle, h.GetSortingAngle(plane, drillDirection, HoleExtensions.AngleWith.Origin)),
+                .Offset = h.GetSortingAngle(plane, drillDirection, HoleExtensions.AngleWith.Axis)}).ToList()
+            Dim sign = If(order = HoleSortOrderEnum.HoleSortOrderReference.Clockwise, -1, 1)
+            Return keyed.OrderBy(Function(k) sign * k.Angle).ThenBy(Function(k) sign * k.Offset).ThenBy(Function(k) k.Index).Select(Function(k) k.Hole).ToList()
+        End Function
+
+        ''' <summary>Puts the holes in their order around the plane's origin (see SortHolesByPosition).</summary>
+        Public Sub Reorder(plane As UUBase.Common.Math.Geometry.Plane3, drillDirection As UUBase.Common.Math.Geometry.Vector3)
+            Dim sorted = SortHolesByPosition(plane, drillDirection, HoleSortOrderEnum.HoleSortOrderReference.DrillHoleDirection, Nothing)
+            For i = 0 To sorted.Count - 1
+                Dim current = IndexOf(sorted(i))
+                If current <> i Then Move(current, i)
+            Next
         End Sub
 
         Private Sub OnSurveyChanged(sender As Object, surveyed As Boolean)

@@ -69,6 +69,10 @@ Namespace Common.Core
             End Get
         End Property
 
+        Public Function GetUniqueID() As Integer
+            Return _uniqueID
+        End Function
+
         Public Sub SetUniqueID(id As Integer) Implements IModifyUnique.SetUniqueID
             _uniqueID = id
         End Sub

@@ -9,7 +9,11 @@ Namespace Common.Core
         Public Enum AngleWith
             Collar
             Toe
+            ''' <summary>The hole's own direction.</summary>
             Origin
+            ''' <summary>The collar's offset across the reference direction.</summary>
+            Axis
+            StartOfHole = Collar
         End Enum
 
         <Extension>
@@ -106,5 +110,41 @@ Namespace Common.Core
         End Function
 
     End Module
+
+End Namespace
+
+Namespace Common.Core
+
+    ''' <summary>The orders holes can be listed in around a ring.</summary>
+    Public NotInheritable Class HoleSortOrderEnum
+
+        Private Sub New()
+        End Sub
+
+        Public Enum HoleSortOrderReference
+            ''' <summary>Counter-clockwise from the drill direction.</summary>
+            DrillHoleDirection
+            Clockwise
+            Counterclockwise
+        End Enum
+
+    End Class
+
+End Namespace
+
+Namespace Common.Core
+
+    ''' <summary>The attribute names the program's exports tag holes with.</summary>
+    Public NotInheritable Class Constants
+
+        Private Sub New()
+        End Sub
+
+        ''' <summary>The attribute holding the hole's ID.</summary>
+        Public Const HOLE_MANHOLE_ATTRIBUTE_NAME As String = "HOLEID"
+        ''' <summary>The attribute holding the ID of the hole's ring.</summary>
+        Public Const RING_DP_ATTRIBUTE_NAME As String = "RING"
+
+    End Class
 
 End Namespace

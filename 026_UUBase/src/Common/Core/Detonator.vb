@@ -252,9 +252,13 @@ Namespace Common.Core
         End Function
 
         ''' <summary>The nominal time (s) of a pyrotechnic delay number, NaN when the series has none.</summary>
-        Public Function GetDelayTimeFromDelayNumber(delayNumber As Double) As Double
+        Public Function GetDelayFromDelayNumber(delayNumber As Double) As Double
             Dim match = _pyrotechnicDelays.FirstOrDefault(Function(d) d.DelayNumber = delayNumber)
             Return If(match Is Nothing, Double.NaN, match.Delay)
+        End Function
+
+        Public Function DelayNumberExists(delayNumber As Double) As Boolean
+            Return _pyrotechnicDelays.Any(Function(d) d.DelayNumber = delayNumber)
         End Function
 
         ''' <summary>The colour of the leg length, or the given colour when the detonator has no such length.</summary>

@@ -423,18 +423,30 @@ Namespace Common.Core
         ''' <summary>The VOD at the widest charge the explosive is made in.</summary>
         Public ReadOnly Property MaximumVelocity As Double
             Get
+                If _vodParameters Is Nothing Then Return Double.NaN
                 Return GetVOD(MaximumManufacturedDiameter)
             End Get
         End Property
 
-        ''' <summary>The VOD (m/s) of a charge of this diameter (m); 0 below the critical diameter.</summary>
+        ''' <summary>Thrown when a VOD is asked of an explosive that has no VOD curve.</summary>
+        <Serializable>
+        Public Class MissingVODException
+            Inherits Exception
+
+            Public Sub New(explosive As Explosive)
+                MyBase.New(String.Format("The explosive '{0}' has no VOD curve.", explosive.ID))
+            End Sub
+        End Class
+
+        ''' <summary>The VOD (m/s) of a charge of this diameter (m); 0 below the critical diameter.
+        ''' An explosive without a VOD curve throws MissingVODException.</summary>
         Public Function GetVOD(diameter As Double) As Double
-            If _vodParameters Is Nothing Then Return Double.NaN
+            If _vodParameters Is Nothing Then Throw New MissingVODException(Me)
             Return _vodParameters.GetVOD(diameter, _loadedDensity)
         End Function
 
         Public Function GetUnclampedVOD(diameter As Double) As Double
-            If _vodParameters Is Nothing Then Return Double.NaN
+            If _vodParameters Is Nothing Then Throw New MissingVODException(Me)
             Return _vodParameters.GetUnclampedVOD(diameter, _loadedDensity)
         End Function
 

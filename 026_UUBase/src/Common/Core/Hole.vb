@@ -51,6 +51,7 @@ Namespace Common.Core
         Private _locked As Boolean
         Private _isSlotHole As Boolean
         Private _pivotPoint As Point3
+        Private _load As Boolean = True
         Private ReadOnly _charges As ChargeCollection
 
         Public Sub New()
@@ -243,6 +244,49 @@ Namespace Common.Core
             End Set
         End Property
 
+        ''' <summary>The hole is to be charged when the ring is loaded.</summary>
+        Public Property Load As Boolean
+            Get
+                Return _load
+            End Get
+            Set(value As Boolean)
+                _load = value
+                OnPropertyChanged(NameOf(Load))
+            End Set
+        End Property
+
+        ''' <summary>The hole's place among its ring's holes (or its slot's), -1 outside a ring.</summary>
+        Public ReadOnly Property Index As Integer
+            Get
+                If Ring Is Nothing Then Return -1
+                Dim i = Ring.Holes.IndexOf(Me)
+                If i < 0 AndAlso Ring.Slot IsNot Nothing Then i = Ring.Slot.Holes.IndexOf(Me)
+                Return i
+            End Get
+        End Property
+
+        ''' <summary>The ID of the ring (row of holes) the hole is in.</summary>
+        Public ReadOnly Property Row As String
+            Get
+                Return If(Ring Is Nothing, String.Empty, Ring.Id)
+            End Get
+        End Property
+
+        ''' <summary>A hole can be changed while it is not locked.</summary>
+        Public Function IsEditable() As Boolean
+            Return Not _locked
+        End Function
+
+        ''' <summary>The plane of the hole's ring, Nothing outside a ring.</summary>
+        Public Function getPlane() As Plane3
+            Return RingPlane
+        End Function
+
+        ''' <summary>The distance along the hole (from the collar) of the point's projection on it.</summary>
+        Public Function getCompInHole(point As Point3) As Double
+            Return Polyline.getProjectionComponent(point)
+        End Function
+
         Public ReadOnly Property Charges As ChargeCollection
             Get
                 Return _charges
@@ -408,19 +452,21 @@ Namespace Common.Core
         ''' <summary>
         ''' The angle by which holes are sorted around a ring: the angle in the plane, counter-clockwise about its
         ''' normal from the reference direction, of the collar or the toe as seen from the plane's origin, or of the
-        ''' hole's own direction (Origin).
+        ''' hole's own direction (Origin); with Axis, the collar's offset across the reference direction.
         ''' </summary>
         Public Function GetSortingAngle(plane As Plane3, referenceDirection As Vector3, angleWith As HoleExtensions.AngleWith) As Double
             Dim v As Vector3
+            Dim n = plane.normal.norm()
             Select Case angleWith
                 Case HoleExtensions.AngleWith.Collar
                     v = Collar - plane.arbitraryPoint()
                 Case HoleExtensions.AngleWith.Toe
                     v = Toe - plane.arbitraryPoint()
+                Case HoleExtensions.AngleWith.Axis
+                    Return (Collar - plane.arbitraryPoint()).dotProduct(n.crossProduct(referenceDirection).norm())
                 Case Else
                     v = Direction
             End Select
-            Dim n = plane.normal.norm()
             Dim inPlane = v - v.dotProduct(n) * n
             Dim refInPlane = referenceDirection - referenceDirection.dotProduct(n) * n
             If inPlane.magnitude() = 0 OrElse refInPlane.magnitude() = 0 Then Return 0
@@ -581,7 +627,7 @@ Namespace Common.Core
             Dim copy As New Hole() With {._id = _id, ._planned = _planned.Clone(), ._surveyed = If(_surveyed Is Nothing, Nothing, _surveyed.Clone()),
                 ._breakthrough = _breakthrough, ._locked = _locked, ._isSlotHole = _isSlotHole,
                 ._pivotPoint = If(_pivotPoint Is Nothing, Nothing, _pivotPoint.Clone()), .Tag = Tag,
-                .DrillingParameters = DrillingParameters, .LoadingParameters = LoadingParameters}
+                .DrillingParameters = DrillingParameters, .LoadingParameters = LoadingParameters, ._load = _load}
             For Each c In _charges
                 copy._charges.Add(c.Clone(copy))
             Next

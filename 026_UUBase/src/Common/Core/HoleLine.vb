@@ -19,6 +19,8 @@ Namespace Common.Core
         Public Property Polyline As Polyline
         Public Property Radius As Double
         Public Property Comments As String = String.Empty
+        ''' <summary>The name the line had where it came from (a survey file's hole name).</summary>
+        Public Property Id As String = String.Empty
         Public Property Details As New HoleLineDetails()
 
         Public ReadOnly Property Collar As Point3
@@ -40,7 +42,7 @@ Namespace Common.Core
         End Property
 
         Public Function Clone() As HoleLine
-            Return New HoleLine(Polyline.Clone(), Radius, Comments) With {.Details = New HoleLineDetails() With {.DateCreated = Details.DateCreated, .DateSurveyed = Details.DateSurveyed}}
+            Return New HoleLine(Polyline.Clone(), Radius, Comments) With {.Id = Id, .Details = New HoleLineDetails() With {.DateCreated = Details.DateCreated, .DateSurveyed = Details.DateSurveyed}}
         End Function
 
         ''' <summary>How far the first line's collar lies from the second's (NaN when either is missing).</summary>

@@ -155,6 +155,7 @@ Namespace Common.Core
             WritePoints(writer, line.Polyline.Points)
             writer.Write(line.Radius)
             writer.Write(If(line.Comments, String.Empty))
+            writer.Write(If(line.Id, String.Empty))
             For Each d In {line.Details.DateCreated, line.Details.DateSurveyed}
                 writer.Write(d.HasValue)
                 If d.HasValue Then writer.Write(d.Value.ToBinary())
@@ -162,7 +163,7 @@ Namespace Common.Core
         End Sub
 
         Private Function ReadLine(reader As BinaryReader) As HoleLine
-            Dim line As New HoleLine(New Polyline(ReadPoints(reader)), reader.ReadDouble(), reader.ReadString())
+            Dim line As New HoleLine(New Polyline(ReadPoints(reader)), reader.ReadDouble(), reader.ReadString()) With {.Id = reader.ReadString()}
             line.Details.DateCreated = If(reader.ReadBoolean(), Date.FromBinary(reader.ReadInt64()), CType(Nothing, Date?))
             line.Details.DateSurveyed = If(reader.ReadBoolean(), Date.FromBinary(reader.ReadInt64()), CType(Nothing, Date?))
             Return line
@@ -192,6 +193,7 @@ Namespace Common.Core
             writer.Write(h.Breakthrough)
             writer.Write(h.Locked)
             writer.Write(h.IsSlotHole)
+            writer.Write(h.Load)
             writer.Write(h.PivotPoint IsNot Nothing)
             If h.PivotPoint IsNot Nothing Then WritePoint(writer, h.PivotPoint)
             writer.Write(h.Charges.Count)
@@ -201,6 +203,7 @@ Namespace Common.Core
                 writer.Write(products.IndexOf(c.Explosive))
                 writer.Write(c.BlastId) : writer.Write(c.Sequence) : writer.Write(c.RelativeSequence)
                 writer.Write(If(c.Label, String.Empty))
+                writer.Write(c.ChargeTypeID)
                 writer.Write(c.primingPoints.Count)
                 For Each p In c.primingPoints
                     writer.Write(p.relativePosition)
@@ -217,12 +220,14 @@ Namespace Common.Core
             h.Breakthrough = reader.ReadBoolean()
             h.Locked = reader.ReadBoolean()
             h.IsSlotHole = reader.ReadBoolean()
+            h.Load = reader.ReadBoolean()
             If reader.ReadBoolean() Then h.PivotPoint = ReadPoint(reader)
             For i = 1 To reader.ReadInt32()
                 Dim c As New Charge(New Polyline(ReadPoints(reader)), Nothing, reader.ReadDouble())
                 c.Explosive = DirectCast(products.Item(reader.ReadInt32()), Explosive)
                 c.BlastId = reader.ReadInt32() : c.Sequence = reader.ReadInt32() : c.RelativeSequence = reader.ReadInt32()
                 c.Label = reader.ReadString()
+                c.ChargeTypeID = reader.ReadInt32()
                 For j = 1 To reader.ReadInt32()
                     Dim p As New PrimingPoint() With {.relativePosition = reader.ReadDouble(), .NumberOfPrimers = reader.ReadInt32(), .NumberOfDetonators = reader.ReadInt32(),
                                                       .Delay = reader.ReadDouble(), .PrimeTime = reader.ReadDouble()}
@@ -253,10 +258,13 @@ Namespace Common.Core
                 Next
             End If
             WriteHoles(writer, s.Holes, products)
-            writer.Write(s.SequenceMapping.Count)
-            For Each kv In s.SequenceMapping
-                writer.Write(s.Holes.IndexOf(kv.Key)) : writer.Write(kv.Value)
+            For Each mapping In {s.SequenceMapping, s.SlotPatternHoleIndexMapping}
+                writer.Write(mapping.Count)
+                For Each kv In mapping
+                    writer.Write(s.Holes.IndexOf(kv.Key)) : writer.Write(kv.Value)
+                Next
             Next
+            WritePoints(writer, s.PivotPoints)
             writer.Write(s.Decks.Count)
             For Each d In s.Decks
                 writer.Write(d.CollarParameter) : writer.Write(d.ToeParameter)
@@ -282,10 +290,13 @@ Namespace Common.Core
                 s.Boundary = New PathF(points)
             End If
             s.Holes.AddRange(ReadHoles(reader, products))
-            For i = 1 To reader.ReadInt32()
-                Dim index = reader.ReadInt32()
-                s.SequenceMapping(s.Holes(index)) = reader.ReadInt32()
+            For Each mapping In {s.SequenceMapping, s.SlotPatternHoleIndexMapping}
+                For i = 1 To reader.ReadInt32()
+                    Dim index = reader.ReadInt32()
+                    mapping(s.Holes(index)) = reader.ReadInt32()
+                Next
             Next
+            s.PivotPoints.AddRange(ReadPoints(reader))
             For i = 1 To reader.ReadInt32()
                 Dim collar = reader.ReadDouble()
                 Dim deck As New SlotDeck(collar, reader.ReadDouble(), s)

@@ -93,6 +93,38 @@ Namespace Common.Core
         ''' <summary>The place in the firing order of each slot hole that has one.</summary>
         Public ReadOnly Property SequenceMapping As New Dictionary(Of Hole, Integer)
 
+        ''' <summary>The index of the slot pattern hole each slot hole was drilled for.</summary>
+        Public ReadOnly Property SlotPatternHoleIndexMapping As New Dictionary(Of Hole, Integer)
+
+        ''' <summary>The places the rig's boom pivoted at to drill the slot.</summary>
+        Public ReadOnly Property PivotPoints As New List(Of Point3)
+
+        ''' <summary>The slot hole's pivot: its own, else the slot pivot nearest its line, else the slot's origin.</summary>
+        Public Function FindPivot(hole As Hole) As Point3
+            If hole Is Nothing Then Return Nothing
+            If hole.PivotPoint IsNot Nothing Then Return hole.PivotPoint
+            Dim nearest = hole.FindPivotPoint(PivotPoints)
+            Return If(nearest, If(Coordinates Is Nothing, hole.Collar, Coordinates.origin))
+        End Function
+
+        ''' <summary>The two slot holes farthest apart across the centre line (left, then right); empty without holes.</summary>
+        Public ReadOnly Property OuterHoles As Hole()
+            Get
+                If _holes.Count = 0 OrElse Coordinates Is Nothing Then Return New Hole() {}
+                Dim across = Coordinates.uVector.norm()
+                Dim ordered = _holes.OrderBy(Function(h) (h.Collar - Coordinates.origin).dotProduct(across)).ToList()
+                Return If(ordered.Count = 1, {ordered(0)}, {ordered.First(), ordered.Last()})
+            End Get
+        End Property
+
+        ''' <summary>The mean angle of the slot holes' directions from the reference direction, in the ring's
+        ''' plane, as holes are sorted around the ring (NaN without holes or ring).</summary>
+        Public Function CalculateAverageSlotHoleAngle(origin As Point3, referenceDirection As Vector3) As Double
+            If _holes.Count = 0 OrElse _ring Is Nothing OrElse _ring.plane Is Nothing Then Return Double.NaN
+            Dim plane As New Plane3(origin, _ring.plane.normal)
+            Return _holes.Average(Function(h) h.GetSortingAngle(plane, referenceDirection, HoleExtensions.AngleWith.Origin))
+        End Function
+
         Private Sub Decks_CollectionChanged(sender As Object, e As NotifyCollectionChangedEventArgs) Handles _decks.CollectionChanged
             RaiseEvent SlotDeckCollectionChanged(Me, e)
         End Sub
@@ -218,7 +250,9 @@ Namespace Common.Core
             Next
             For Each d In _decks
                 Dim deckCopy As New SlotDeck(d.CollarParameter, d.ToeParameter, copy)
-                deckCopy.Charges.AddRange(d.Charges.Where(Function(c) chargeMap.ContainsKey(c)).Select(Function(c) chargeMap(c)))
+                For Each c In d.Charges.Where(Function(x) chargeMap.ContainsKey(x))
+                    deckCopy.Charges.Add(chargeMap(c))
+                Next
                 copy._decks.Add(deckCopy)
             Next
             Return copy
@@ -231,16 +265,46 @@ Namespace Common.Core
     <Serializable>
     Public Class SlotDeck
 
+        ''' <summary>The charges of a deck; each knows its deck while it is in it.</summary>
+        <Serializable>
+        Public Class DeckChargeCollection
+            Inherits Collection(Of Charge)
+
+            Private ReadOnly _deck As SlotDeck
+
+            Public Sub New(deck As SlotDeck)
+                _deck = deck
+            End Sub
+
+            Protected Overrides Sub InsertItem(index As Integer, item As Charge)
+                If item IsNot Nothing Then item.SlotDeck = _deck
+                MyBase.InsertItem(index, item)
+            End Sub
+
+            Protected Overrides Sub RemoveItem(index As Integer)
+                If Me(index) IsNot Nothing AndAlso Me(index).SlotDeck Is _deck Then Me(index).SlotDeck = Nothing
+                MyBase.RemoveItem(index)
+            End Sub
+        End Class
+
         Public Sub New(collarParameter As Double, toeParameter As Double, slot As Slot)
             Me.CollarParameter = collarParameter
             Me.ToeParameter = toeParameter
             Me.Slot = slot
+            Charges = New DeckChargeCollection(Me)
         End Sub
 
         Public Property CollarParameter As Double
         Public Property ToeParameter As Double
         Public Property Slot As Slot
-        Public ReadOnly Property Charges As New List(Of Charge)
+        Public ReadOnly Property Charges As DeckChargeCollection
+
+        ''' <summary>Puts every charge of the deck in the blast (-1: in none).</summary>
+        Public Sub SetAllBlastIDs(blastId As Integer)
+            For Each c In Charges
+                c.BlastId = blastId
+            Next
+        End Sub
 
         Public ReadOnly Property Length As Double
             Get

@@ -239,6 +239,14 @@ Namespace Common.Core
             End Set
         End Property
 
+        ''' <summary>True when the curve cannot give a VOD: no ideal velocity, or no terms for a fitted curve.</summary>
+        Public ReadOnly Property IsMissingValues As Boolean
+            Get
+                If _curveType = VODCurveType.CriticalToIdealLine Then Return Not (_idealVelocity > 0)
+                Return Not (_viSlope <> 0 OrElse _viIntercept > 0) OrElse Not (_m > 0)
+            End Get
+        End Property
+
         ''' <summary>The ideal VOD at a density (the curve's own density when density is not positive).</summary>
         Public Function GetIdealVOD(density As Double) As Double
             If _curveType = VODCurveType.CriticalToIdealLine Then Return _idealVelocity

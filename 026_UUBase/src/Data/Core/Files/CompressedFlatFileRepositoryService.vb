@@ -21,13 +21,13 @@ Namespace Data.Core.Files
 
         Public ReadOnly Property RepositoryPath As String
 
-        Public ReadOnly Property Mines As New PersistableRepository(Of Mine)
-        Public ReadOnly Property Suppliers As New PersistableRepository(Of Supplier)
-        Public ReadOnly Property Explosives As New PersistableRepository(Of Explosive)
-        Public ReadOnly Property Rocks As New PersistableRepository(Of Rock)
-        Public ReadOnly Property Primers As New PersistableRepository(Of Primer)
-        Public ReadOnly Property Detonators As New PersistableRepository(Of Detonator)
-        Public ReadOnly Property DrillRigs As New PersistableRepository(Of DrillRig)
+        Public ReadOnly Property Mines As New PersistableRepository(Of Global.UUBase.Common.Core.Mine)
+        Public ReadOnly Property Suppliers As New PersistableRepository(Of Global.UUBase.Common.Core.Supplier)
+        Public ReadOnly Property Explosives As New PersistableRepository(Of Global.UUBase.Common.Core.Explosive)
+        Public ReadOnly Property Rocks As New PersistableRepository(Of Global.UUBase.Common.Core.Rock)
+        Public ReadOnly Property Primers As New PersistableRepository(Of Global.UUBase.Common.Core.Primer)
+        Public ReadOnly Property Detonators As New PersistableRepository(Of Global.UUBase.Common.Core.Detonator)
+        Public ReadOnly Property DrillRigs As New PersistableRepository(Of Global.UUBase.Common.Core.DrillRig)
 
         ''' <summary>True when any kind of item changed since the last load or save.</summary>
         Public ReadOnly Property IsDirty As Boolean
