@@ -28,7 +28,7 @@ Namespace Serialization
         Protected Overridable Sub DefineMappings()
             For Each t In {GetType(LineStyle2DP), GetType(TextStyleDP), GetType(PolygonStyleDP), GetType(PointStyleDP),
                            GetType(SVGStampDP), GetType(Point3DP), GetType(Plane3DP), GetType(MeshDP), GetType(LicenseFileTypeDP),
-                           GetType(ExplosiveDP), GetType(RockDP)}
+                           GetType(ExplosiveDP), GetType(RockDP), GetType(PointMarkerDP)}
                 _registered.Add(t)
             Next
         End Sub
