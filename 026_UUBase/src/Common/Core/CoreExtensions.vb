@@ -16,6 +16,13 @@ Namespace Common.Core
             StartOfHole = Collar
         End Enum
 
+        ''' <summary>The length of the hole along its line (the surveyed one when there is one). An extension,
+        ''' not a member, so that files importing the Hole class keep the Length unit class.</summary>
+        <Extension>
+        Public Function length(hole As Hole) As Double
+            Return If(hole.IsSurveyed, hole.Surveyed, hole.Planned).Length
+        End Function
+
         <Extension>
         Public Function CalculateRotationAngle(hole As Hole) As Double
             Return hole.CalculateRotationAngle(False)

@@ -153,9 +153,6 @@ Namespace Common.Core
             End Get
         End Property
 
-        Public Function length() As Double
-            Return ActiveLine.Length
-        End Function
 
         ''' <summary>The unit vector from collar to toe.</summary>
         Public ReadOnly Property Direction As Vector3
@@ -486,9 +483,9 @@ Namespace Common.Core
         ''' <summary>Sets the hole's line and moves its charges by the rule.</summary>
         Private Sub ReplaceActiveLine(newLine As Polyline, rule As SurveyChargeRule)
             Dim ranges = ChargeRanges()
-            Dim oldLength = length()
+            Dim oldLength = ActiveLine.Length
             If _surveyed IsNot Nothing Then _surveyed.Polyline = newLine Else _planned.Polyline = newLine
-            AdjustCharges(ranges, oldLength, length(), rule)
+            AdjustCharges(ranges, oldLength, ActiveLine.Length, rule)
             OnPropertyChanged(NameOf(Polyline))
         End Sub
 
@@ -540,32 +537,32 @@ Namespace Common.Core
                 If copyCharges Then HoleExtensions.CloneChargesOnTo(Me, plannedHole)
             End If
             Dim ranges = ChargeRanges()
-            Dim plannedLength = length()
+            Dim plannedLength = ActiveLine.Length
             Surveyed = surveyed
-            AdjustCharges(ranges, plannedLength, length(), SurveyChargeRule.AdjustCollarThenAdjustLength)
+            AdjustCharges(ranges, plannedLength, ActiveLine.Length, SurveyChargeRule.AdjustCollarThenAdjustLength)
             _locked = True
         End Sub
 
         Private Sub Survey(newLine As Polyline, rule As SurveyChargeRule, comments As String)
             Dim ranges = ChargeRanges()
-            Dim oldLength = length()
+            Dim oldLength = ActiveLine.Length
             Surveyed = New HoleLine(newLine, Radius, comments)
-            AdjustCharges(ranges, oldLength, length(), rule)
+            AdjustCharges(ranges, oldLength, ActiveLine.Length, rule)
             _locked = True
             OnPropertyChanged(NameOf(Polyline))
         End Sub
 
-        Public Sub ConvertToSurveyedHoleWithNewCollar(newCollar As Point3, newLength As Double, rule As SurveyChargeRule, comments As String)
+        Public Sub ConvertToSurveyedHoleWithNewCollar(newCollar As Point3, newLength As Double, rule As SurveyChargeRule, Optional comments As String = "")
             Survey(New Polyline({newCollar.Clone(), newCollar + newLength * _planned.Polyline.Direction.norm()}), rule, comments)
         End Sub
 
-        Public Sub ConvertToSurveyedHoleWithNewCollarAndToe(newCollar As Point3, newToe As Point3, rule As SurveyChargeRule, comments As String)
+        Public Sub ConvertToSurveyedHoleWithNewCollarAndToe(newCollar As Point3, newToe As Point3, rule As SurveyChargeRule, Optional comments As String = "")
             Survey(New Polyline({newCollar.Clone(), newToe.Clone()}), rule, comments)
         End Sub
 
         ''' <summary>A surveyed line from a new collar, of the given length and rotation in the ring plane
         ''' (the planned direction when the hole has no ring).</summary>
-        Public Sub ConvertToSurveyedHoleWithNewCollarLengthAndRotation(newCollar As Point3, newLength As Double, rotation As Double, rule As SurveyChargeRule, comments As String)
+        Public Sub ConvertToSurveyedHoleWithNewCollarLengthAndRotation(newCollar As Point3, newLength As Double, rotation As Double, rule As SurveyChargeRule, Optional comments As String = "")
             Dim dir As Vector3 = _planned.Polyline.Direction.norm()
             If RingPlane IsNot Nothing Then
                 Dim axes = PlaneAxes(RingPlane)
@@ -574,12 +571,12 @@ Namespace Common.Core
             Survey(New Polyline({newCollar.Clone(), newCollar + newLength * dir}), rule, comments)
         End Sub
 
-        Public Sub ConvertToSurveyedHoleWithNewLength(newLength As Double, rule As SurveyChargeRule, comments As String)
+        Public Sub ConvertToSurveyedHoleWithNewLength(newLength As Double, rule As SurveyChargeRule, Optional comments As String = "")
             Dim c = _planned.Collar
             Survey(New Polyline({c.Clone(), c + newLength * _planned.Polyline.Direction.norm()}), rule, comments)
         End Sub
 
-        Public Sub ConvertToSurveyedHoleWithNewToe(newToe As Point3, rule As SurveyChargeRule, comments As String)
+        Public Sub ConvertToSurveyedHoleWithNewToe(newToe As Point3, rule As SurveyChargeRule, Optional comments As String = "")
             Survey(New Polyline({_planned.Collar.Clone(), newToe.Clone()}), rule, comments)
         End Sub
 
@@ -587,9 +584,9 @@ Namespace Common.Core
         Public Sub RemoveSurveyedHole()
             If _surveyed Is Nothing Then Return
             Dim ranges = ChargeRanges()
-            Dim oldLength = length()
+            Dim oldLength = ActiveLine.Length
             Surveyed = Nothing
-            AdjustCharges(ranges, oldLength, length(), SurveyChargeRule.AdjustCollarThenAdjustLength)
+            AdjustCharges(ranges, oldLength, ActiveLine.Length, SurveyChargeRule.AdjustCollarThenAdjustLength)
             _locked = False
         End Sub
 

@@ -10,7 +10,7 @@ Namespace Common.Core
     ''' </summary>
     <Serializable>
     Public Class Ring
-        Implements INotifyPropertyChanged
+        Implements INotifyPropertyChanged, Interfaces.ICoreEntity
 
         <NonSerialized> Private _propertyChanged As PropertyChangedEventHandler
         Public Custom Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
@@ -65,7 +65,7 @@ Namespace Common.Core
             If ring._slot IsNot Nothing Then Slot = ring._slot.Clone()
         End Sub
 
-        Public Property Id As String
+        Public Property Id As String Implements Interfaces.ICoreEntity.ID
             Get
                 Return _id
             End Get

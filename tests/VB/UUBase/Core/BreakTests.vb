@@ -77,3 +77,80 @@ Namespace UUBase.CoreEntities
     End Class
 
 End Namespace
+
+Namespace UUBase.CoreEntities
+
+    Public Class BlastTests
+
+        ''' <summary>A blast as the program makes one: its rings, and its place among the scenario's blasts.</summary>
+        Private Class TestBlast
+            Inherits Global.UUBase.Common.Core.Blast
+
+            Private ReadOnly _rings As List(Of Ring)
+
+            Public Sub New(rings As List(Of Ring), index As Integer)
+                MyBase.New("B1")
+                _rings = rings
+                Me.Index = index
+            End Sub
+
+            Public ReadOnly Property Index As Integer
+
+            Protected Overrides Function GetRingsInvolved() As List(Of Ring)
+                Return _rings
+            End Function
+
+            Public Sub Save(stream As IO.Stream)
+                WriteToStream(stream, calmeZo.Aegis.Base.Version.MostRecent)
+            End Sub
+
+            Public Function Load(stream As IO.Stream) As Integer
+                Return ReadFromStream(stream)
+            End Function
+        End Class
+
+        <Fact>
+        Public Sub BlastHoldsTheChargesThatNameItsPlaceAndKeepsItsResults()
+            Dim ring As New Ring("R1") With {.plane = New Global.UUBase.Common.Math.Geometry.Plane3(New Global.UUBase.Common.Math.Geometry.Point3(0, 0, 0), Global.UUBase.Common.Math.Geometry.Vector3.North)}
+            Dim hole = HoleFactory.NewStraightHole("H", New Global.UUBase.Common.Math.Geometry.Point3(0, 0, 0), New Global.UUBase.Common.Math.Geometry.Point3(0, 0, 20), 0.05, False)
+            ring.Holes.Add(hole)
+            Dim explosive As New Explosive("EX", "ANFO", 0.8, 3.7, VODParameters.ANFO_LD)
+            For Each range In {Tuple.Create(2.0, 8.0, 1), Tuple.Create(10.0, 18.0, 0)}
+                Dim c As New Charge(New Global.UUBase.Common.Math.Geometry.Polyline(), explosive, 0.05)
+                hole.addCharge(c)
+                c.SetRange(range.Item1, range.Item2)
+                c.BlastId = range.Item3
+            Next
+
+            Dim blast As New TestBlast(New List(Of Ring) From {ring}, 0)
+            Assert.Single(blast.Charges)
+            Assert.Equal(hole.Charges(1).mass, blast.MassOfExplosives, 9)
+            Assert.Equal(blast.MassOfExplosives, blast.MassOfExplosivesRelativeToAnfo, 6)
+            Assert.False(BlastExtensions.IsEmpty(blast))
+            Dim box = blast.TransformedChargePolylines.GetBoundingBoxPoints()
+            Assert.Equal(-4.0, box.Item1.Z, 6)
+            Assert.Equal(4.0, box.Item2.Z, 6)
+
+            hole.Charges(1).BlastId = 1
+            Assert.Single(blast.Charges)
+            blast.ChangesMade()
+            Assert.True(blast.IsEmpty)
+
+            blast.OreVolumeBroken = 100
+            blast.HostRockVolumeBroken = 20
+            blast.OreDistribution = New Global.UUBase.Common.Distributions.Weibull(0.3, 1.2)
+            blast.HostRockDistribution = New Global.UUBase.Common.Distributions.Weibull(0.5, 1.0)
+            Using ms As New IO.MemoryStream()
+                blast.Save(ms)
+                ms.Position = 0
+                Dim read As New TestBlast(New List(Of Ring), -1)
+                Assert.Equal(5, read.Load(ms))
+                Assert.Equal("B1", read.Id)
+                Assert.Equal(120.0, read.TotalVolumeBroken)
+                Assert.IsType(Of Global.UUBase.Common.Distributions.DoubleWeibull)(read.TotalDistribution)
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace
