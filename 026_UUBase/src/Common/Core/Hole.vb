@@ -334,6 +334,29 @@ Namespace Common.Core
                                      Select(Function(p) p.PrimeTime * 1000.0), distinct, separator, "0.#")
         End Function
 
+        ''' <summary>
+        ''' What a view writes beside the hole: its priming points' prime times (ms, rounded), delay
+        ''' numbers, or both ("number (time)"), collar to toe, joined by commas; empty when not shown.
+        ''' </summary>
+        Public Function GetTimingsString(rounding As UUBase.Common.Math.Rounding, type As UUBase.Common.Sorting.TableSortOptions.RingDelayTypeFilter) As String
+            Dim points = _charges.OrderBy(Function(c) c.From).SelectMany(Function(c) c.OrderedPrimingPoints()).ToList()
+            Dim time As Func(Of PrimingPoint, String) = Function(p) If(Double.IsNaN(p.PrimeTime), String.Empty,
+                If(rounding Is Nothing, (p.PrimeTime * 1000.0).ToString("0.#"), rounding.RoundToString(p.PrimeTime * 1000.0)))
+            Dim number As Func(Of PrimingPoint, String) = Function(p) If(Double.IsNaN(p.GetDelayNumber()), String.Empty, p.GetDelayNumber().ToString("0"))
+            Dim texts As IEnumerable(Of String)
+            Select Case type
+                Case UUBase.Common.Sorting.TableSortOptions.RingDelayTypeFilter.Timing
+                    texts = points.Select(time)
+                Case UUBase.Common.Sorting.TableSortOptions.RingDelayTypeFilter.DelayNumber
+                    texts = points.Select(number)
+                Case UUBase.Common.Sorting.TableSortOptions.RingDelayTypeFilter.DelayNumberAndTiming
+                    texts = points.Select(Function(p) If(number(p).Length = 0, time(p), String.Format("{0} ({1})", number(p), time(p))))
+                Case Else
+                    Return String.Empty
+            End Select
+            Return String.Join(", ", texts.Where(Function(t) t.Length > 0))
+        End Function
+
         ''' <summary>True when a charge of the hole is in the given blast (any blast when blastIndex is negative);
         ''' with allCharges, only when every charge is.</summary>
         Public Function isInBlast(blastIndex As Integer, allCharges As Boolean) As Boolean

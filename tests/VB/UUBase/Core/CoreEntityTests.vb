@@ -164,6 +164,8 @@ Namespace UUBase.CoreEntities
             Assert.Equal(explosive, read.Holes(0).Charges(0).Explosive)
             Assert.Equal(detonator, pp.Detonator)
             Assert.Equal("25", read.Holes(0).GetDelayTimesString(True, " "c))
+            Assert.Equal("25", read.Holes(0).GetTimingsString(Nothing, Global.UUBase.Common.Sorting.TableSortOptions.RingDelayTypeFilter.Timing))
+            Assert.Equal(String.Empty, read.Holes(0).GetTimingsString(Nothing, Global.UUBase.Common.Sorting.TableSortOptions.RingDelayTypeFilter.NotShown))
             Assert.Equal(1, read.GetPivotCount())
         End Sub
 
