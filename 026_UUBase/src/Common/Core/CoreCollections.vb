@@ -126,7 +126,7 @@ Namespace Common.Core
     Public Class HoleCollection
         Inherits OwnedCollection(Of Hole)
 
-        Private ReadOnly _owner As Ring
+        Private ReadOnly _ringOf As Func(Of Ring)
 
         Public Event ChargePropertyChanged(sender As Object, e As ObservableCollectionWithElementPropertyChanged(Of Charge).ElementPropertyChangedEventArgs)
         Public Event PrimingPointPropertyChanged(sender As Object, e As ObservableCollectionWithElementPropertyChanged(Of PrimingPoint).ElementPropertyChangedEventArgs)
@@ -139,11 +139,17 @@ Namespace Common.Core
         End Sub
 
         Public Sub New(owner As Ring)
-            _owner = owner
+            _ringOf = Function() owner
+        End Sub
+
+        ''' <summary>The holes of a slot: they belong to whatever ring the slot belongs to.</summary>
+        Public Sub New(ringOf As Func(Of Ring))
+            _ringOf = ringOf
         End Sub
 
         Protected Overrides Sub Adopt(item As Hole)
-            If _owner IsNot Nothing Then item.Ring = _owner
+            Dim ring = If(_ringOf Is Nothing, Nothing, _ringOf.Invoke())
+            If ring IsNot Nothing Then item.Ring = ring
         End Sub
 
         Private Sub Hook(item As Hole, attach As Boolean)

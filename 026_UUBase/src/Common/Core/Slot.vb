@@ -34,12 +34,14 @@ Namespace Common.Core
         Private _ring As Ring
         Private _index As Integer
         Private WithEvents _decks As New ObservableCollection(Of SlotDeck)
-        Private ReadOnly _holes As New HoleCollection()
+        Private ReadOnly _holes As HoleCollection
 
         Public Sub New()
+            _holes = New HoleCollection(Function() _ring)
         End Sub
 
         Public Sub New(coordinates As CoordinatePlane3, slotPatternId As String)
+            Me.New()
             Me.Coordinates = coordinates
             Id = If(slotPatternId, String.Empty)
         End Sub
