@@ -106,6 +106,41 @@ Namespace UU_IO.DXF
         ''' </remarks>
         Public Property Points As List(Of Point3D)
 
+        ''' <summary>
+        ''' Reads the block that starts at the reader's current token, with its entities as
+        ''' geometry in the converter's base units, up to the group code 0 after its ENDBLK.
+        ''' </summary>
+        Public Sub New(ByVal reader As DXFTokenReader, ByVal unitConverter As UnitConverter)
+            MyBase.New(reader)
+            Dim basePoint As Point3D = PointAt(X_ORIGIN, Nothing)
+            If basePoint IsNot Nothing Then
+                Me.X = basePoint.X
+                Me.Y = basePoint.Y
+                Me.Z = basePoint.Z
+            End If
+            Me.Layers = New List(Of DXFLayer)
+            Me.Entities = New List(Of DXFEntity)
+            Me.UnClassifiedKeyWords = New HashSet(Of String)
+            Me.Polylines = New List(Of Polyline)
+            Me.Lines = New List(Of Line)
+            Me.Meshes = New List(Of Mesh)
+            Me.Faces = New List(Of ThreeDFace)
+            Me.Points = New List(Of Point3D)
+            Do Until IsBlockEnd(reader.CurrentToken)
+                If reader.CurrentToken Is Nothing Then
+                    Throw New Exceptions.DXFEndOfFileException(String.Format("The file ended inside block {0}.", Me.Name))
+                ElseIf DXFEntity.IsEntityStart(reader.CurrentToken) Then
+                    Dim entity As DXFEntity = DXFEntity.CreateEntity(reader)
+                    Me.Entities.Add(entity)
+                    DXFSection.AddGeometry(entity.GetGeometry(unitConverter), Me.Polylines, Me.Lines, Me.Meshes, Me.Faces, Me.Points)
+                Else
+                    Me.UnClassifiedKeyWords.Add(reader.CurrentToken.Value)
+                    SkipObject(reader)
+                End If
+            Loop
+            SkipObject(reader)
+        End Sub
+
 
         ''' <summary>
         ''' Determines wheter the current <see cref="DXFCurrentToken"/> contains the start of a BLOCK section
@@ -117,11 +152,11 @@ Namespace UU_IO.DXF
         ''' <returns></returns>
         <MethodImpl(MethodImplOptions.AggressiveInlining)>
         Public Shared Function IsBlockStart(ByVal token As DXFTokenReader.DXFCurrentToken) As Boolean
-            Return IsGroupCodeAndValue(DXFTokenReader.DXFGroupCodes.Type_Text, c.[END] & c.BLOCK, token)
+            Return IsGroupCodeAndValue(DXFTokenReader.DXFGroupCodes.Type_Text, BLOCK_START_NAME, token)
         End Function
 
         Public Shared Function IsBlockEnd(ByVal token As DXFTokenReader.DXFCurrentToken) As Boolean
-            Return IsGroupCodeAndValue(DXFTokenReader.DXFGroupCodes.Type_Text, c.[END].BLOCK, token)
+            Return IsGroupCodeAndValue(DXFTokenReader.DXFGroupCodes.Type_Text, BLOCK_END_NAME, token)
         End Function
 
         ''' <summary>
@@ -151,6 +186,17 @@ Namespace UU_IO.DXF.Entities
         ''' This is the AutoCAD layer that the entity resides on.
         ''' </summary>
         Public Property Layer As String
+
+        Protected Sub New()
+        End Sub
+
+        ''' <summary>
+        ''' Reads the entity that starts at the reader's current token, up to the next group code 0.
+        ''' </summary>
+        Protected Sub New(ByVal reader As DXFTokenReader)
+            MyBase.New(reader)
+            Me.Layer = ValueOf(LAYER_GROUP_CODE)
+        End Sub
 
         ''' <summary>
         ''' Converts all points to the proper base units.
@@ -292,6 +338,27 @@ Namespace UU_IO.DXF.Entities
         Public Property Point2 As Point3D
         Public Property Point3 As Point3D
         Public Property Point4 As Point3D
+
+        ''' <summary>
+        ''' A triangle repeats its third corner as the fourth; it is read with Point4 Nothing.
+        ''' </summary>
+        Public Sub New(ByVal reader As DXFTokenReader)
+            MyBase.New(reader)
+            Me.Point1 = PointAt(10, Layer)
+            Me.Point2 = PointAt(11, Layer)
+            Me.Point3 = PointAt(12, Layer)
+            Me.Point4 = PointAt(13, Layer)
+            If Me.Point4 = Me.Point3 Then Me.Point4 = Nothing
+            Me.POINT1_COORDINATES = ToCoordinates(Me.Point1)
+            Me.POINT2_COORDINATES = ToCoordinates(Me.Point2)
+            Me.POINT3_COORDINATES = ToCoordinates(Me.Point3)
+            Me.POINT4_COORDINATES = ToCoordinates(Me.Point4)
+        End Sub
+
+        Private Shared Function ToCoordinates(ByVal point As Point3D) As Double()
+            If point Is Nothing Then Return Nothing
+            Return New Double() {point.X, point.Y, point.Z}
+        End Function
 
 
         Public ReadOnly Property IsTriangle As Boolean

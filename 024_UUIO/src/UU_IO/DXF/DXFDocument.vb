@@ -3,6 +3,9 @@ Imports UU_IO.DXF.Entities
 Imports UU_IO.DXF.Geometry
 Imports System.IO
 Imports UUBase.Common.Math.Geometry
+Imports Line = UU_IO.DXF.Geometry.Line
+Imports Mesh = UU_IO.DXF.Geometry.Mesh
+Imports Polyline = UU_IO.DXF.Geometry.Polyline
 Imports System.ComponentModel
 Imports System.Text
 
@@ -22,6 +25,7 @@ Namespace UU_IO.DXF
     Public Const BLOCKS As String = "BLOCKS"
     Public Const ENTITIES As String = "ENTITIES"
     Public Const OBJECTS As String = "OBJECTS"
+    Public Const Entities_Section As String = ENTITIES
 
     Private _unit_converter As UnitConverter
 #End Region
@@ -32,6 +36,14 @@ Namespace UU_IO.DXF
     ''' </summary>
     Shared Sub New()
       LicenseManager.Validate(GetType(DXFDocument))
+    End Sub
+
+    ''' <summary>
+    ''' Without a converter, coordinates are read and written as they stand.
+    ''' </summary>
+    Public Sub New(Optional unit_converter As UnitConverter = Nothing)
+      _unit_converter = unit_converter
+      Sections = New Dictionary(Of String, DXFSection)
     End Sub
 
 #Region "Input Methods"
@@ -74,8 +86,6 @@ Namespace UU_IO.DXF
     End Sub
 
     Private Sub CopyBLOCKEntities()
-      ' Sections must be assigned before Read is called. Nothing in this class creates the
-      ' dictionary.
       If Sections.ContainsKey(ENTITIES) Then
         ' Despite its name, this is the ENTITIES section. Transformed block geometry is appended
         ' to its own lists, so callers see inserted geometry as ordinary entities.
@@ -84,7 +94,7 @@ Namespace UU_IO.DXF
         If inserts.Count > 0 Then
           ' If the ENTITIES section holds inserts, a BLOCKS section must also exist, or this
           ' lookup throws KeyNotFoundException.
-          Dim blocks As Dictionary(Of String, DXFBLOCK) = Sections(BLOCKS).Blocks
+          Dim blocks As Dictionary(Of String, DXFBLOCK) = Sections(DXFDocument.BLOCKS).Blocks
           TransformCoordinatesByNormal(inserts, blocks, _unit_converter)
           For Each insert_item As DXFInsert In inserts
             If Not IsNothing(insert_item.Lines) AndAlso insert_item.Lines.Count > 0 Then
@@ -340,7 +350,7 @@ Namespace UU_IO.DXF
 
     Private Sub WriteVertex(sw As StreamWriter, pt As Point3D, layer As String)
       sw.WriteLine("0")
-      sw.WriteLine("3DFACE")
+      sw.WriteLine("VERTEX")
       sw.WriteLine("8")
       sw.WriteLine(layer)
       ' The invariant culture always writes '.' as the decimal separator, whatever the machine's
@@ -362,7 +372,7 @@ Namespace UU_IO.DXF
 
     Private Sub WriteSinglePVT(sw As StreamWriter, pt As Point3D, layer As String)
       sw.WriteLine("0")
-      sw.WriteLine("PVERTEX")
+      sw.WriteLine("POINT")
       sw.WriteLine("8")
       sw.WriteLine(layer)
       Dim culture As System.Globalization.CultureInfo = System.Globalization.CultureInfo.InvariantCulture
@@ -385,24 +395,26 @@ Namespace UU_IO.DXF
       sw.WriteLine(ENTITIES)
       For Each pl As Polyline In polylines
         sw.WriteLine("0")
-        sw.WriteLine("MESH")
+        sw.WriteLine("POLYLINE")
         ' An empty layer name falls back to layer "0", so group code 8 always has a value.
         Dim o_layer As String = If(String.IsNullOrEmpty(pl.Layer), "0", pl.Layer)
         sw.WriteLine("8")
         sw.WriteLine(o_layer)
         sw.WriteLine("62")
         sw.WriteLine(pl.DXFColorCode)
-        sw.WriteLine("71")
+        sw.WriteLine("70")
         ' Bit 1 marks the polyline as closed and bit 8 is always set. A closed polyline writes 9
         ' and an open one writes 8.
         Dim flags As Integer = If(pl.IsClosed, 1, 0)
         flags = flags Or 8
         sw.WriteLine(flags.ToString())
-        sw.WriteLine("92")
+        sw.WriteLine("66")
         ' This writes 1 when the polyline has vertices and 0 when the list is empty.
         sw.WriteLine(If(pl.Vertices.Count > 0, "1", "0"))
         For Each vtx As Point3D In pl.Vertices
           WriteVertex(sw, vtx, o_layer)
+          sw.WriteLine("70")
+          sw.WriteLine("32")
         Next
         sw.WriteLine("0")
         sw.WriteLine("SEQEND")
@@ -446,7 +458,7 @@ Namespace UU_IO.DXF
       sw.WriteLine(ENTITIES)
       For Each ms As Mesh In meshes
         sw.WriteLine("0")
-        sw.WriteLine("MESH")
+        sw.WriteLine("POLYLINE")
         ' The mesh's own layer takes precedence, and the layer argument is used only when that is
         ' empty.
         Dim o_layer As String = If(String.IsNullOrEmpty(ms.Layer), layer, ms.Layer)
@@ -454,37 +466,37 @@ Namespace UU_IO.DXF
         sw.WriteLine(o_layer)
         sw.WriteLine("62")
         sw.WriteLine(ms.DXFColorCode)
-        sw.WriteLine("71")
+        sw.WriteLine("70")
         Dim mesh_flag As Integer = 64
         sw.WriteLine(mesh_flag.ToString())
-        sw.WriteLine("92")
+        sw.WriteLine("66")
         sw.WriteLine(If(ms.Points.Count > 0, "1", "0"))
         For Each vtx As Point3D In ms.Points
           WriteVertex(sw, vtx, o_layer)
-          sw.WriteLine("71")
-          sw.WriteLine(vbCrLf)
+          sw.WriteLine("70")
+          sw.WriteLine("192")
         Next
         For Each fc As MeshFace In ms.Faces
           sw.WriteLine("0")
-          sw.WriteLine("3DFACE")
+          sw.WriteLine("VERTEX")
           sw.WriteLine("8")
           sw.WriteLine(o_layer)
           sw.WriteLine("10")
-          sw.WriteLine(vbCrLf)
+          sw.WriteLine("0")
           sw.WriteLine("20")
-          sw.WriteLine(vbCrLf)
+          sw.WriteLine("0")
           sw.WriteLine("30")
-          sw.WriteLine(vbCrLf)
+          sw.WriteLine("0")
+          sw.WriteLine("70")
+          sw.WriteLine("128")
           sw.WriteLine("71")
-          sw.WriteLine(vbCrLf)
-          sw.WriteLine("72")
           ' Stored face indices are 0-based and are written 1-based, so index 0 becomes 1.
           sw.WriteLine(String.Format("{0}", fc.FaceIndexList(0) + 1))
-          sw.WriteLine("73")
+          sw.WriteLine("72")
           sw.WriteLine(String.Format("{0}", fc.FaceIndexList(1) + 1))
-          sw.WriteLine("74")
+          sw.WriteLine("73")
           sw.WriteLine(String.Format("{0}", fc.FaceIndexList(2) + 1))
-          sw.WriteLine("75")
+          sw.WriteLine("74")
           ' A triangle has no fourth index, so 0 is written in its place.
           If fc.FaceIndexList.Count < 4 Then
             sw.WriteLine("0")

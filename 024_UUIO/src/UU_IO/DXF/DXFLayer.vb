@@ -5,6 +5,12 @@ Public Class DXFLayer : Inherits DXFObject
     Public Const COLOR_CODE As Integer = 62
 #End Region
 
+    Public Sub New(ByVal reader As DXFTokenReader)
+        MyBase.New(reader)
+        Dim color As String = ValueOf(COLOR_CODE)
+        If color IsNot Nothing Then Me.ColorIndex = StringToInteger(color)
+    End Sub
+
 #Region "Properties"
     Public Property ColorIndex() As Integer
 #End Region

@@ -51,7 +51,73 @@ Public MustInherit Class DXFObject
 
 #End Region
 
+#Region "Constructors"
+
+    Protected Sub New()
+    End Sub
+
+    ''' <summary>
+    ''' Reads the object that starts at the reader's current token (group code 0): its group codes
+    ''' and values up to the next group code 0, where the reader is left. The name is the first
+    ''' value under group code 2, else the keyword that opened the object.
+    ''' </summary>
+    Protected Sub New(ByVal reader As DXFTokenReader)
+        Me.Name = reader.CurrentToken.Value
+        Me.Contents = New List(Of Tuple(Of Integer, String))
+        Dim named As Boolean = False
+        Do While reader.ReadNext() AndAlso reader.CurrentToken.GroupCode <> KEY_WORD_GROUP_CODE
+            Dim token As DXFTokenReader.DXFCurrentToken = reader.CurrentToken
+            Me.Contents.Add(Tuple.Create(token.GroupCode, token.Value))
+            If token.GroupCode = STRING_GROUP_CODE AndAlso Not named Then
+                Me.Name = token.Value
+                named = True
+            ElseIf token.GroupCode = SUBCLASS_GROUP_CODE Then
+                Me.Subclass = token.Value
+            End If
+        Loop
+    End Sub
+
+#End Region
+
 #Region "Methods"
+
+    ''' <summary>
+    ''' Skips the object that starts at the reader's current token, leaving the reader at the next
+    ''' group code 0.
+    ''' </summary>
+    Protected Shared Sub SkipObject(ByVal reader As DXFTokenReader)
+        Do While reader.ReadNext() AndAlso reader.CurrentToken.GroupCode <> KEY_WORD_GROUP_CODE
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' The point read under an X group code and the Y and Z codes 10 and 20 above it, in file
+    ''' units; Nothing when the object holds no X value under that code.
+    ''' </summary>
+    Protected Function PointAt(ByVal x_group_code As Integer, ByVal layer As String) As Geometry.Point3D
+        Dim point As Geometry.Point3D = Nothing
+        For Each pair As Tuple(Of Integer, String) In Me.Contents
+            If pair.Item1 = x_group_code Then
+                point = New Geometry.Point3D(layer) With {.X = StringToDouble(pair.Item2)}
+            ElseIf point IsNot Nothing AndAlso pair.Item1 = x_group_code + 10 Then
+                point.Y = StringToDouble(pair.Item2)
+            ElseIf point IsNot Nothing AndAlso pair.Item1 = x_group_code + 20 Then
+                point.Z = StringToDouble(pair.Item2)
+            End If
+        Next
+        Return point
+    End Function
+
+    ''' <summary>
+    ''' The last value read under a group code, or Nothing.
+    ''' </summary>
+    Protected Function ValueOf(ByVal group_code As Integer) As String
+        Dim result As String = Nothing
+        For Each pair As Tuple(Of Integer, String) In Me.Contents
+            If pair.Item1 = group_code Then result = pair.Item2
+        Next
+        Return result
+    End Function
 
     ''' <summary>
     ''' Parses with the invariant culture, so "1.5" reads the same on every machine locale and "1,5"
@@ -86,6 +152,10 @@ Public MustInherit Class DXFObject
 #End Region
 
 #Region "Shared members"
+
+    Public Enum GROUP_CODE As Integer
+        KEY_WORD = 0
+    End Enum
 
     ''' <summary>
     ''' A null token gives False rather than throwing.

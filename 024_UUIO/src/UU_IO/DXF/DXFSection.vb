@@ -96,7 +96,70 @@ Public Class DXFSection : Inherits DXFObject
 
 #End Region
 
+#Region "Constructors"
+
+    ''' <summary>
+    ''' Reads the section that starts at the reader's current token, up to its ENDSEC, where the
+    ''' reader is left. Entities come out as geometry in the converter's base units.
+    ''' </summary>
+    Public Sub New(ByVal reader As DXFTokenReader, ByVal unitConverter As UUBase.Common.Math.Units.UnitConverter)
+        MyBase.New(reader)
+        Me.Tables = New Dictionary(Of String, DXFTable)
+        Me.Blocks = New Dictionary(Of String, DXFBLOCK)
+        Me.Entities = New List(Of DXFEntity)
+        Me.Inserts = New List(Of DXFInsert)
+        Me.UnClassifiedKeyWords = New HashSet(Of String)
+        Me.Polylines = New List(Of Polyline)
+        Me.Lines = New List(Of Line)
+        Me.Meshes = New List(Of Mesh)
+        Me.Faces = New List(Of ThreeDFace)
+        Me.Points = New List(Of Point3D)
+        Do Until IsSectionEnd(reader.CurrentToken)
+            Dim token As DXFTokenReader.DXFCurrentToken = reader.CurrentToken
+            If token Is Nothing Then
+                Throw New DXFEndOfFileException(String.Format("The file ended inside section {0}.", Me.Name))
+            ElseIf DXFTable.IsTableStart(token) Then
+                Dim table As New DXFTable(reader)
+                If Not Me.Tables.ContainsKey(table.Name) Then Me.Tables.Add(table.Name, table)
+            ElseIf DXFBLOCK.IsBlockStart(token) Then
+                Dim block As New DXFBLOCK(reader, unitConverter)
+                Me.Blocks(block.Name) = block
+            ElseIf DXFInsert.IsInsertStart(token) Then
+                Dim insert As New DXFInsert(reader)
+                Me.Inserts.Add(insert)
+                Me.Entities.Add(insert)
+            ElseIf DXFEntity.IsEntityStart(token) Then
+                Dim entity As DXFEntity = DXFEntity.CreateEntity(reader)
+                Me.Entities.Add(entity)
+                AddGeometry(entity.GetGeometry(unitConverter), Me.Polylines, Me.Lines, Me.Meshes, Me.Faces, Me.Points)
+            Else
+                Me.UnClassifiedKeyWords.Add(token.Value)
+                SkipObject(reader)
+            End If
+        Loop
+    End Sub
+
+#End Region
+
 #Region "Shared Members"
+
+    ''' <summary>
+    ''' Puts an entity's geometry in the list of its kind; Nothing is left out.
+    ''' </summary>
+    Friend Shared Sub AddGeometry(ByVal geometry As GeometricEntity, ByVal polylines As List(Of Polyline), ByVal lines As List(Of Line),
+                                  ByVal meshes As List(Of Mesh), ByVal faces As List(Of ThreeDFace), ByVal points As List(Of Point3D))
+        If TypeOf geometry Is Polyline Then
+            polylines.Add(DirectCast(geometry, Polyline))
+        ElseIf TypeOf geometry Is Line Then
+            lines.Add(DirectCast(geometry, Line))
+        ElseIf TypeOf geometry Is Mesh Then
+            meshes.Add(DirectCast(geometry, Mesh))
+        ElseIf TypeOf geometry Is ThreeDFace Then
+            faces.Add(DirectCast(geometry, ThreeDFace))
+        ElseIf TypeOf geometry Is Point3D Then
+            points.Add(DirectCast(geometry, Point3D))
+        End If
+    End Sub
 
     ''' <summary>
     ''' A section opens only on a keyword-group token whose value is exactly SECTION. A null token

@@ -12,6 +12,25 @@ Public Class DXFTable
     ''' </summary>
     Public Property Layers As System.Collections.Generic.List(Of DXFLayer)
 
+    ''' <summary>
+    ''' Reads the table that starts at the reader's current token, with its layer entries, up to
+    ''' the group code 0 after its ENDTAB.
+    ''' </summary>
+    Public Sub New(ByVal reader As DXFTokenReader)
+        MyBase.New(reader)
+        Me.Layers = New System.Collections.Generic.List(Of DXFLayer)
+        Do Until IsTableEnd(reader.CurrentToken)
+            If reader.CurrentToken Is Nothing Then
+                Throw New Exceptions.DXFEndOfFileException(String.Format("The file ended inside table {0}.", Me.Name))
+            ElseIf DXFLayer.IsLayerStart(reader.CurrentToken) Then
+                Me.Layers.Add(New DXFLayer(reader))
+            Else
+                SkipObject(reader)
+            End If
+        Loop
+        SkipObject(reader)
+    End Sub
+
 #Region "functions"
 
     Public Shared Function IsTableStart(ByVal token As DXFTokenReader.DXFCurrentToken) As Boolean

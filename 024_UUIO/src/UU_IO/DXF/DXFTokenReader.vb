@@ -9,6 +9,27 @@ Namespace UU_IO.DXF
         Private stream As Stream
         Private reader As StreamReader
 
+        ''' <summary>
+        ''' Group code of a comment line; a written file opens with one.
+        ''' </summary>
+        Public Const DXF_SECTION_INDICATOR As String = "999"
+
+        ''' <summary>
+        ''' Group code 0 carries the text that opens an entity, table entry or section.
+        ''' </summary>
+        Public Enum DXFGroupCodes As Integer
+            Type_Text = 0
+        End Enum
+
+        Public Sub New(ByVal fileName As String)
+            Me.fileName = fileName
+            Me.stream = File.OpenRead(fileName)
+        End Sub
+
+        Public Sub New(ByVal stream As Stream)
+            Me.stream = stream
+        End Sub
+
 #Region "Events"
 
         Public Event ReportProgress(ByVal progressPercentage As Integer)
@@ -102,6 +123,18 @@ Namespace UU_IO.DXF
 #End Region
 
         Partial Public Class DXFCurrentToken
+
+            ''' <summary>
+            ''' A group code that is not a whole number throws DXFParsingException.
+            ''' </summary>
+            Public Sub New(ByVal code As String, ByVal value As String)
+                Dim number As Integer
+                If Not Integer.TryParse(code.Trim(), Globalization.NumberStyles.Integer, Globalization.CultureInfo.InvariantCulture, number) Then
+                    Throw New DXFParsingException(String.Format("Error parsing group code {0}. Text is not a whole number.", code))
+                End If
+                Me.GroupCode = number
+                Me.Value = value.Trim()
+            End Sub
 
 #Region "Properties"
 

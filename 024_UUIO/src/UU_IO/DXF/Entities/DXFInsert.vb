@@ -29,6 +29,30 @@ Namespace UU_IO.DXF.Entities
         Public Const INSERT_NORMAL_Y As Integer = 220
         Public Const INSERT_NORMAL_Z As Integer = 230
 
+        ''' <summary>
+        ''' Scales default to 1 and the array counts to one column and one row; the normal stays
+        ''' Nothing when the file gives none.
+        ''' </summary>
+        Public Sub New(reader As DXFTokenReader)
+            MyBase.New(reader)
+            BlockName = ValueOf(INSERT_BLOCK_NAME)
+            Origin = If(PointAt(INSERT_ORIGIN_X, Layer), New Point3D(0, 0, 0, Layer))
+            Normal = PointAt(INSERT_NORMAL_X, Layer)
+            ScaleX = NumberOf(INSERT_SCALE_X, 1)
+            ScaleY = NumberOf(INSERT_SCALE_Y, 1)
+            ScaleZ = NumberOf(INSERT_SCALE_Z, 1)
+            Rotation = NumberOf(INSERT_ROTATION, 0)
+            ColumnCount = CInt(NumberOf(INSERT_COLUMN_COUNT, 1))
+            RowCount = CInt(NumberOf(INSERT_ROW_COUNT, 1))
+            ColumnSpacing = CInt(NumberOf(INSERT_COLUMN_SPACING, 0))
+            RowSpacing = CInt(NumberOf(INSERT_ROW_SPACING, 0))
+        End Sub
+
+        Private Function NumberOf(group_code As Integer, default_value As Double) As Double
+            Dim value As String = ValueOf(group_code)
+            Return If(value Is Nothing, default_value, StringToDouble(value))
+        End Function
+
         Public Property BlockName As String
         Public Property Origin As Point3D
         Public Property Normal As Point3D

@@ -17,6 +17,12 @@ Namespace UU_IO.DXF.Entities
         Public Const END_Y_NAME As Integer = 21
         Public Const END_Z_NAME As Integer = 31
 
+        Public Sub New(reader As DXFTokenReader)
+            MyBase.New(reader)
+            StartPoint = PointAt(START_X_NAME, Layer)
+            EndPoint = PointAt(END_X_NAME, Layer)
+        End Sub
+
         Public Property StartPoint As Point3D
 
         Public Property EndPoint As Point3D
@@ -41,7 +47,7 @@ Namespace UU_IO.DXF.Entities
                 newEndPoint = ConvertPointToProperUnit(newEndPoint, unitConverter)
             End If
 
-            Return New Line(Layer, newStartPoint, newEndPoint)
+            Return New Geometry.Line(Layer, newStartPoint, newEndPoint)
         End Function
 
         ''' <summary>

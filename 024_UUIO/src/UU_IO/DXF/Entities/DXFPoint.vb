@@ -17,6 +17,16 @@ Namespace UU_IO.DXF.Entities
         Public Property Y() As Double
         Public Property Z() As Double
 
+        Public Sub New(ByVal reader As DXFTokenReader)
+            MyBase.New(reader)
+            Dim point = PointAt(X_NAME, Layer)
+            If point IsNot Nothing Then
+                X = point.X
+                Y = point.Y
+                Z = point.Z
+            End If
+        End Sub
+
         Public Function ToPoint3D() As UU_IO.DXF.Geometry.Point3D
             Return New UU_IO.DXF.Geometry.Point3D(X, Y, Z, Layer)
         End Function
@@ -79,6 +89,33 @@ Namespace UU_IO.DXF.Entities
         Public Const VERTEX_COUNT As Integer = 90
         Public Const X_NAME As Integer = 10
         Public Const Y_NAME As Integer = 20
+
+        ''' <summary>
+        ''' Each vertex opens at an X value (10) and lies at the elevation (38).
+        ''' </summary>
+        Public Sub New(ByVal reader As DXFTokenReader)
+            MyBase.New(reader)
+            Vertices = New System.Collections.Generic.List(Of DXFVertex)
+            For Each pair In Contents
+                Select Case pair.Item1
+                    Case LWPOLYLINE_FLAG_GROUP_CODE
+                        _IsClosed = (StringToInteger(pair.Item2) And 1) <> 0
+                    Case LWPOLYLINE_COLOR_GROUP_CODE
+                        _ColorCode = StringToInteger(pair.Item2)
+                    Case LWPOLYLINE_ELEVATION_CODE
+                        _Elevation = StringToDouble(pair.Item2)
+                    Case VERTEX_COUNT
+                        _VertexCount = StringToInteger(pair.Item2)
+                    Case X_NAME
+                        Vertices.Add(New DXFVertex(StringToDouble(pair.Item2), 0, 0))
+                    Case Y_NAME
+                        If Vertices.Count > 0 Then Vertices(Vertices.Count - 1).Y = StringToDouble(pair.Item2)
+                End Select
+            Next
+            For Each v In Vertices
+                v.Z = Elevation
+            Next
+        End Sub
 
         ' Properties
         Public Property Vertices() As System.Collections.Generic.List(Of DXFVertex)
@@ -148,6 +185,34 @@ Namespace UU_IO.DXF.Entities
             PolygonMeshClosed = 32
             PolyfaceMesh = 64
         End Enum
+
+        ''' <summary>
+        ''' Reads the header, then the VERTEX entities up to SEQEND: face records (flag 128 without
+        ''' 64) go to Faces, the others to Vertices. A polygon mesh then gets its faces built.
+        ''' </summary>
+        Public Sub New(ByVal reader As DXFTokenReader)
+            MyBase.New(reader)
+            Vertices = New System.Collections.Generic.List(Of DXFVertex)
+            Faces = New System.Collections.Generic.List(Of DXFVertex)
+            Dim flags As Integer = 0
+            If ValueOf(POLYLINE_FLAG_GROUP_CODE) IsNot Nothing Then flags = StringToInteger(ValueOf(POLYLINE_FLAG_GROUP_CODE))
+            If ValueOf(POLYLINE_COLOR_GROUP_CODE) IsNot Nothing Then _ColorCode = StringToInteger(ValueOf(POLYLINE_COLOR_GROUP_CODE))
+            _IsClosed = (flags And PolylineType.closed) <> 0
+            _IsThreeD = (flags And PolylineType.ThreeD) <> 0
+            _IsPolygonMesh = (flags And PolylineType.PolygonMesh) <> 0
+            _IsPolygonMeshClosed = (flags And PolylineType.PolygonMeshClosed) <> 0
+            _IsPolyFaceMesh = (flags And PolylineType.PolyfaceMesh) <> 0
+            Do While DXFVertex.IsVertex(reader.CurrentToken)
+                Dim v As New DXFVertex(reader)
+                If v.IsPolyfaceMeshVertex AndAlso Not v.Is3DPolyfaceMesh Then
+                    Faces.Add(v)
+                Else
+                    Vertices.Add(v)
+                End If
+            Loop
+            If IsPolylineEnd(reader.CurrentToken) Then SkipObject(reader)
+            BuildMeshFaces()
+        End Sub
 
         ' Properties
         Public Property Vertices() As System.Collections.Generic.List(Of DXFVertex)

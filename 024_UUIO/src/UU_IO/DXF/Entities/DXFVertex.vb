@@ -130,6 +130,55 @@ Public Class DXFVertex : Inherits DXFEntity : Implements IEquatable(Of DXFVertex
 
 #End Region
 
+#Region "Constructors"
+
+    ''' <summary>
+    ''' Reads a VERTEX entity. Face indices are read without their sign, which only marks an
+    ''' invisible edge.
+    ''' </summary>
+    Public Sub New(ByVal reader As DXFTokenReader)
+        MyBase.New(reader)
+        Dim point As Point3D = PointAt(X_NAME, Layer)
+        If point IsNot Nothing Then
+            Me.X = point.X
+            Me.Y = point.Y
+            Me.Z = point.Z
+        End If
+        Dim flags As Integer = 0
+        If ValueOf(VERTEX_FLAG_GROUP_CODE) IsNot Nothing Then flags = StringToInteger(ValueOf(VERTEX_FLAG_GROUP_CODE))
+        Me._Is3DPolylineVertex = (flags And VertexFlags.ThreeDPolylineVertex) <> 0
+        Me._Is3DPolyfaceMesh = (flags And VertexFlags.ThreeDPolyfaceMesh) <> 0
+        Me._IsPolyfaceMeshVertex = (flags And VertexFlags.PolyfaceMeshVertex) <> 0
+        Me.FaceVertex1 = FaceIndex(FACE_1_NAME)
+        Me.FaceVertex2 = FaceIndex(FACE_2_NAME)
+        Me.FaceVertex3 = FaceIndex(FACE_3_NAME)
+        Me.FaceVertex4 = FaceIndex(FACE_4_NAME)
+    End Sub
+
+    ''' <summary>
+    ''' A face record (True) or a point of no kind yet.
+    ''' </summary>
+    Public Sub New(ByVal isFaceRecord As Boolean)
+        Me._IsPolyfaceMeshVertex = isFaceRecord
+    End Sub
+
+    ''' <summary>
+    ''' A point of a 3D polyline.
+    ''' </summary>
+    Public Sub New(ByVal x As Double, ByVal y As Double, ByVal z As Double)
+        Me.X = x
+        Me.Y = y
+        Me.Z = z
+        Me._Is3DPolylineVertex = True
+    End Sub
+
+    Private Function FaceIndex(ByVal group_code As Integer) As Integer
+        Dim value As String = ValueOf(group_code)
+        Return If(value Is Nothing, 0, Math.Abs(StringToInteger(value)))
+    End Function
+
+#End Region
+
 #Region "Methods"
 
     Public Function ToPoint3D() As Point3D

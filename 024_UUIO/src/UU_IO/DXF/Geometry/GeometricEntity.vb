@@ -4,6 +4,13 @@ Namespace UU_IO.DXF.Geometry
 ''' </summary>
 Public MustInherit Class GeometricEntity
 
+    Protected Sub New()
+    End Sub
+
+    Protected Sub New(layer As String)
+        Me.Layer = layer
+    End Sub
+
 #Region "Properties"
 
     Public Property Layer As String

@@ -5,6 +5,12 @@ Namespace UU_IO.DXF.Geometry
 Public Class Line
     Inherits GeometricEntity
 
+    Public Sub New(layer As String, startPoint As Point3D, endPoint As Point3D)
+        MyBase.New(layer)
+        Me.privateStartPoint = startPoint
+        Me.privateEndPoint = endPoint
+    End Sub
+
 #Region "Properties"
 
     Private privateStartPoint As Point3D

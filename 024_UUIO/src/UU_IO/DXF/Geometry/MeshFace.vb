@@ -2,6 +2,10 @@ Namespace UU_IO.DXF.Geometry
 Public Class MeshFace
     Inherits GeometricEntity
 
+    Public Sub New(faceIndexList As List(Of Integer))
+        Me._FaceIndexList = faceIndexList
+    End Sub
+
 #Region "Properties"
 
     Private _FaceIndexList As List(Of Integer)

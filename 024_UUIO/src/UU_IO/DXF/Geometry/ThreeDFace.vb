@@ -5,6 +5,14 @@ Namespace UU_IO.DXF.Geometry
 Public Class ThreeDFace
     Inherits GeometricEntity
 
+    Public Sub New(point1 As Point3D, point2 As Point3D, point3 As Point3D, Optional point4 As Point3D = Nothing, Optional layer As String = Nothing)
+        MyBase.New(layer)
+        Me.Point1 = point1
+        Me.Point2 = point2
+        Me.Point3 = point3
+        Me.Point4 = point4
+    End Sub
+
 #Region "Properties"
 
     Public Property Point1 As Point3D
