@@ -55,7 +55,7 @@ Public MustInherit Class AbstractRowUnitObject
     ''' The unit to display this value in (index)
     ''' </summary>
     ''' <remarks>If this is set to the index of a unit, the display value will be updated and displayvalue will be in the given unit during the next read operation</remarks>
-    Public Property DisplayUnit As Integer Implements IDisplayDecimalsWithUnits.DisplayUnit, IProdiveUnitSelection.DisplayUnit
+    Public Property DisplayUnit As Integer Implements IDisplayDecimalsWithUnits.DisplayUnit
         Get
             ' Without a converter every row reports unit index 0.
             If Not UnitConverter Is Nothing Then Return UnitConverter.TargetIndex Else Return 0
@@ -68,14 +68,14 @@ Public MustInherit Class AbstractRowUnitObject
             ' the new unit. Listeners are notified last, so they read values already in that unit.
             UnitConverter.TargetIndex = value
             UpdateDisplayedValues()
-            OnPropertyChanged(BasicConfig.PI_DISPLAY_UNIT)
+            OnPropertyChanged(PI_DISPLAY_UNIT)
         End Set
     End Property
     ''' <summary>
     ''' Derived rows rebuild their displayed values from the converter, digits and trailing-zero
     ''' setting. This runs after each of those changes except a converter swap.
     ''' </summary>
-    Public MustOverride Sub UpdateDisplayedValues() Implements IDisplayDecimalsWithUnits.UpdateDisplayedValues
+    Public MustOverride Sub UpdateDisplayedValues()
 
     Public Event PropertyChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs) Implements INotifyPropertyChanged.PropertyChanged
     Public Const PI_DEFAULT_UNIT As String = "DefaultUnit"
@@ -83,7 +83,7 @@ Public MustInherit Class AbstractRowUnitObject
     ''' <summary>
     '''  Raises a propertyChange
     ''' </summary>
-    Public Sub OnPropertyChanged(ByVal str As String) Implements IDisplayDecimalsWithUnits.OnPropertyChanged
+    Public Sub OnPropertyChanged(ByVal str As String)
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(str))
     End Sub
 
@@ -111,7 +111,7 @@ Public MustInherit Class AbstractRowUnitObject
     ''' <summary>
     ''' Returns the name of the currently configured DisplayUnit
     ''' </summary>
-    Public ReadOnly Property DisplayUnitString As String Implements IDisplayDecimalsWithUnits.DisplayUnitString, IProdiveUnitSelection.DisplayUnitString
+    Public ReadOnly Property DisplayUnitString As String Implements IDisplayDecimalsWithUnits.DisplayUnitString
         Get
             ' Empty text when no converter is set, matching the index 0 fallback.
             If Not UnitConverter Is Nothing Then Return UnitConverter.getName(Me.DisplayUnit) Else Return String.Empty
@@ -129,7 +129,7 @@ Public MustInherit Class AbstractRowUnitObject
             _displayUnitSelector = value
             ' Raises the same property name as a DisplayUnit change, so listeners on the unit also
             ' react when the selector is shown or hidden.
-            OnPropertyChanged(BasicConfig.PI_DISPLAY_UNIT)
+            OnPropertyChanged(PI_DISPLAY_UNIT)
         End Set
     End Property
 

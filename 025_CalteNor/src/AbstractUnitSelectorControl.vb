@@ -14,6 +14,10 @@ Partial Public Class AbstractUnitSelectorControl
         ''' </summary>
         Public Property UnitIndex As Integer
 
+        Public Sub New(ByVal unitIndex As Integer)
+            Me.UnitIndex = unitIndex
+        End Sub
+
         ''' <summary>
         ''' Runs once, before the nested type is first used.
         ''' </summary>

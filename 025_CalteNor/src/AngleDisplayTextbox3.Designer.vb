@@ -57,7 +57,7 @@ Partial Class AngleDisplayTextbox3
         Me.Controls.Add(Me.UnitsLabel)
         Me.MaximumSize = New System.Drawing.Size(1000000, 20)
         Me.MinimumSize = New System.Drawing.Size(27, 20)
-        Me.Name = Global.CalteNor.My.Resources.Design__Code.str_AngleDisplayTextbox2Name
+        Me.Name = Global.CalteNor.My.Resources.Resources.str_AngleDisplayTextbox2Name
         Me.Size = New System.Drawing.Size(79, 20)
         Me.ResumeLayout(False)
 

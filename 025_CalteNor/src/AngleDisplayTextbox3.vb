@@ -83,12 +83,12 @@ Public Class AngleDisplayTextbox3
 
         If IgnoreAngularConverter Then
             showValue(mwhValue)
-            UnitsLabel.Text = Global.CalteNor.My.Resources.Display.DEGREE_SYMBOL
+            UnitsLabel.Text = Global.CalteNor.My.Resources.Resources.DEGREE_SYMBOL
         ElseIf mConv Is Nothing Then
             ' hopefully the programmer will set set the converter to something useful
             ' if we got this far, the angle should be in radians
             showValue(mwhValue)
-            UnitsLabel.Text = Global.CalteNor.My.Resources.Library__Messages.str_rad
+            UnitsLabel.Text = Global.CalteNor.My.Resources.Strings.str_rad
         Else
             If IsDumpConvention Then
                 Dim qNum As AngularConverter.QuadrantNumber
@@ -105,7 +105,7 @@ Public Class AngleDisplayTextbox3
                 End If
             End If
             TextBoxX1.Text = mConv.Format(mwhValue, False, Nothing, False)
-            UnitsLabel.Text = Global.CalteNor.My.Resources.Display.DEGREE_SYMBOL
+            UnitsLabel.Text = Global.CalteNor.My.Resources.Resources.DEGREE_SYMBOL
 
         End If
         Return

@@ -17,8 +17,8 @@ Partial Public Class BulkEnergyUnitSelectorControl
     ''' NaN, zero or a converter that is not a BulkEnergyConverter exits without touching the texts;
     ''' TargetIndex on the passed converter is left at 0.
     ''' </summary>
-    Public Overrides Sub UpdateValues(unit_converter As Common.Math.Units.UnitConverter, base_value As Double)
-        Dim conv = TryCast(unit_converter, Common.Math.Units.BulkEnergyConverter)
+    Public Overrides Sub UpdateValues(unit_converter As UUBase.Common.Math.Units.UnitConverter, base_value As Double)
+        Dim conv = TryCast(unit_converter, UUBase.Common.Math.Units.BulkEnergyConverter)
         If base_value.isNanOrZero Then
             conv = Nothing
         End If
@@ -27,10 +27,10 @@ Partial Public Class BulkEnergyUnitSelectorControl
         End If
 
         conv.TargetIndex = 1
-        Dim val_inch As String = $"{New Common.Math.Rounding(Common.Math.Rounding.RoundingOptions.None, 0.01).RoundToString(conv.ConvertFromBase(base_value))} {conv.getName(conv.TargetIndex)}"
+        Dim val_inch As String = $"{New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.None, 0.01).RoundToString(conv.ConvertFromBase(base_value))} {conv.getName(conv.TargetIndex)}"
         Dim width_in = TextRenderer.MeasureText(val_inch, Font).Width
         conv.TargetIndex = 0
-        Dim val_mm As String = $"{New Common.Math.Rounding(Common.Math.Rounding.RoundingOptions.None, 0.01).RoundToString(conv.ConvertFromBase(base_value))} {conv.getName(conv.TargetIndex)}"
+        Dim val_mm As String = $"{New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.None, 0.01).RoundToString(conv.ConvertFromBase(base_value))} {conv.getName(conv.TargetIndex)}"
         Dim width_mm = TextRenderer.MeasureText(val_mm, Font).Width
         Dim max_width = {width_in, width_mm}.Max() + 10
         ' The resource format strings get max_width as {0} and the value as {1}; the label formats

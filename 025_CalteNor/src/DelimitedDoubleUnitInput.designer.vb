@@ -62,7 +62,7 @@ Partial Class DelimitedDoubleUnitInput
         Me.PushButton.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
         Me.PushButton.ColorTable = DevComponents.DotNetBar.eButtonColor.Flat
         resources.ApplyResources(Me.PushButton, "PushButton")
-        Me.PushButton.Image = Global.CalteNor.My.Resources.r.calc_value_using_grid_16x16
+        Me.PushButton.Image = Global.CalteNor.My.Resources.Resources.calc_value_using_grid_16x16
         Me.PushButton.Name = "PushButton"
         Me.PushButton.Shape = New DevComponents.DotNetBar.RoundRectangleShapeDescriptor()
         Me.PushButton.Style = DevComponents.DotNetBar.eDotNetBarStyle.Office2010
@@ -90,7 +90,7 @@ Partial Class DelimitedDoubleUnitInput
         'WarningPictureBox
         '
         Me.WarningPictureBox.BackColor = System.Drawing.Color.Transparent
-        Me.WarningPictureBox.Image = Global.CalteNor.My.Resources.r.error_14x14
+        Me.WarningPictureBox.Image = Global.CalteNor.My.Resources.Resources.error_14x14
         resources.ApplyResources(Me.WarningPictureBox, "WarningPictureBox")
         Me.WarningPictureBox.Name = "WarningPictureBox"
         Me.WarningPictureBox.TabStop = False

@@ -281,7 +281,7 @@ Public Class DelimitedDoubleUnitInput
 
     Private p_display_unit_selector As Boolean
     <ComponentModel.DefaultValue(False)>
-    Public Property DisplayUnitSelector As Boolean
+    Public Property DisplayUnitSelector As Boolean Implements IProdiveUnitSelection.DisplayUnitSelector
         Get
             Return p_display_unit_selector
         End Get
@@ -296,7 +296,7 @@ Public Class DelimitedDoubleUnitInput
 
 
     Private p_displayed_digits As Integer
-    Public Property DisplayedDigits As Integer
+    Public Property DisplayedDigits As Integer Implements IDisplayDecimalsWithUnits.DisplayedDigits
         Get
             Return Me.p_displayed_digits
         End Get
@@ -313,7 +313,7 @@ Public Class DelimitedDoubleUnitInput
     Public Const PI_DISPLEYED_DIGITS As String = "DisplayDigits"
 
     Private p_trailing_zeros As Boolean
-    Public Property DisplayTrailingZeros As Boolean
+    Public Property DisplayTrailingZeros As Boolean Implements IDisplayDecimalsWithUnits.DisplayTrailingZeros
         Get
             Return Me.p_trailing_zeros
         End Get

@@ -89,16 +89,16 @@ Imports UUBase.Extensions
         txt_width += 10
         ' Every value sits in a span of that same width, so the text after it starts at one x
         ' position on all buttons.
-        Me.btn_gcc.Text = String.Format("<span width=""{0}"">{1}</span>{2}", txt_width, gcc, h.t.str_span_width_span_span_width_Density)
-        Me.btn_kgcm.Text = String.Format("<span width=""{0}"">{1}</span>{2}", txt_width, kgcm, h.t.str_span_width_span_span_width_Density1)
-        Me.btn_lbsft3.Text = String.Format("<span width=""{0}"">{1}</span>{2}", txt_width, lbsft3, h.t.str_span_width_span_span_width_Density2)
-        Me.btn_sg.Text = String.Format("<span width=""{0}"">{1}</span>{2}", txt_width, sg, h.t.str_span_width_span_span_width_Density3)
-        Me.btn_tft3.Text = String.Format("<span width=""{0}"">{1}</span>{2}", txt_width, tft3, h.t.str_span_width_span_span_width_Density4)
-        Me.btn_tm3.Text = String.Format("<span width=""{0}"">{1}</span>{2}", txt_width, tm3, h.t.str_span_width_span_span_width_Density5)
+        Me.btn_gcc.Text = String.Format("<span width=""{0}"">{1}</span>{2}", txt_width, gcc, My.Resources.Strings.str_span_width_span_span_width_Density)
+        Me.btn_kgcm.Text = String.Format("<span width=""{0}"">{1}</span>{2}", txt_width, kgcm, My.Resources.Strings.str_span_width_span_span_width_Density1)
+        Me.btn_lbsft3.Text = String.Format("<span width=""{0}"">{1}</span>{2}", txt_width, lbsft3, My.Resources.Strings.str_span_width_span_span_width_Density2)
+        Me.btn_sg.Text = String.Format("<span width=""{0}"">{1}</span>{2}", txt_width, sg, My.Resources.Strings.str_span_width_span_span_width_Density3)
+        Me.btn_tft3.Text = String.Format("<span width=""{0}"">{1}</span>{2}", txt_width, tft3, My.Resources.Strings.str_span_width_span_span_width_Density4)
+        Me.btn_tm3.Text = String.Format("<span width=""{0}"">{1}</span>{2}", txt_width, tm3, My.Resources.Strings.str_span_width_span_span_width_Density5)
 
         ' The group headers use the same width so they line up with the button columns.
-        Me.lbl_metric.Text = String.Format(h.t.str_span_width_Metric_span_span_width2, txt_width)
-        Me.lbl_imperial.Text = String.Format(h.t.str_span_width_Imperial_span_span_width2, txt_width)
-        Me.lbl_other.Text = String.Format(h.t.str_span_width_Other_span_span_width, txt_width)
+        Me.lbl_metric.Text = String.Format(My.Resources.Strings.str_span_width_Metric_span_span_width2, txt_width)
+        Me.lbl_imperial.Text = String.Format(My.Resources.Strings.str_span_width_Imperial_span_span_width2, txt_width)
+        Me.lbl_other.Text = String.Format(My.Resources.Strings.str_span_width_Other_span_span_width, txt_width)
     End Sub
 End Class

@@ -204,7 +204,7 @@ Public Class DetonatorComboBox
         DropDownColumns = columns.ConvertToCsvList()
 
         ' Headers are separated by new lines and assigned to the columns by position.
-        DropDownColumnsHeaders = String.Join(Environment.NewLine, {Texts.str_ID1, Texts.str_Name, Texts.str_Type, Texts.str_Manufacturer})
+        DropDownColumnsHeaders = String.Join(Environment.NewLine, {My.Resources.Strings.str_ID1, My.Resources.Strings.str_Name, My.Resources.Strings.str_Type, My.Resources.Strings.str_Manufacturer})
         EnablePopupResize = True
         DropDownWidth = 480
         DropDownHeight = 250

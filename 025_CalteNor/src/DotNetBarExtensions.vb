@@ -29,11 +29,11 @@ Public Module DotNetBarExtensions
         ' This menu has no Opening handler, so all three items stay enabled whatever the selection
         ' or clipboard holds.
         Dim context_menu As New ContextMenu()
-        Dim item_ut As MenuItem = New MenuItem(Texts.str_ut)
+        Dim item_ut As MenuItem = New MenuItem(My.Resources.Strings.str_ut)
         AddHandler item_ut.Click, AddressOf rtb.Cut
-        Dim item_copy As MenuItem = New MenuItem(Texts.str_Copy)
+        Dim item_copy As MenuItem = New MenuItem(My.Resources.Strings.str_Copy)
         AddHandler item_copy.Click, AddressOf rtb.Copy
-        Dim item_paste As MenuItem = New MenuItem(Texts.str_Paste)
+        Dim item_paste As MenuItem = New MenuItem(My.Resources.Strings.str_Paste)
         AddHandler item_paste.Click, AddressOf rtb.Paste
 
         context_menu.MenuItems.Add(item_ut)
@@ -45,16 +45,16 @@ Public Module DotNetBarExtensions
 
     Public Sub AddStandardContextMenu(input_textbox As d.Controls.TextBoxX)
         Dim context_menu As New ContextMenuStrip()
-        Dim item_ut As ToolStripMenuItem = New ToolStripMenuItem(Texts.str_ut)
+        Dim item_ut As ToolStripMenuItem = New ToolStripMenuItem(My.Resources.Strings.str_ut)
         AddHandler item_ut.Click, Sub() input_textbox.Cut()
 
-        Dim item_copy As ToolStripMenuItem = New ToolStripMenuItem(Texts.str_Copy)
+        Dim item_copy As ToolStripMenuItem = New ToolStripMenuItem(My.Resources.Strings.str_Copy)
         AddHandler item_copy.Click, Sub() input_textbox.Copy()
 
-        Dim item_paste As ToolStripMenuItem = New ToolStripMenuItem(Texts.str_Paste)
+        Dim item_paste As ToolStripMenuItem = New ToolStripMenuItem(My.Resources.Strings.str_Paste)
         AddHandler item_paste.Click, Sub() input_textbox.Paste()
 
-        Dim item_delete As ToolStripMenuItem = New ToolStripMenuItem(Texts.str_Delete1)
+        Dim item_delete As ToolStripMenuItem = New ToolStripMenuItem(My.Resources.Strings.str_Delete1)
         AddHandler item_delete.Click, Sub() input_textbox.SelectedText = String.Empty
 
         context_menu.Items.Add(item_ut)
@@ -89,7 +89,7 @@ Public Module DotNetBarExtensions
         If topMenu Is Nothing OrElse topMenu.SubItems.Count = 0 Then Return
         ' Items that are not ContextMenuItem count as the Common group. Seeding from the first
         ' item means that item never gets a separator.
-        Dim currentGroup As String = Texts.str_Common
+        Dim currentGroup As String = My.Resources.Strings.str_Common
         Dim cmi As d.BaseItem = TryCast(topMenu.SubItems(0), Components.ContextMenuItem)
         If cmi IsNot Nothing Then
             currentGroup = DirectCast(cmi, Components.ContextMenuItem).GroupName
@@ -98,7 +98,7 @@ Public Module DotNetBarExtensions
         End If
 
         For Each di As d.BaseItem In topMenu.SubItems
-            Dim groupname As String = Texts.str_Common
+            Dim groupname As String = My.Resources.Strings.str_Common
             cmi = TryCast(di, Components.ContextMenuItem)
 
             If cmi IsNot Nothing Then
@@ -110,7 +110,7 @@ Public Module DotNetBarExtensions
             ' A separator goes on the first item of each new group, except right after the Common
             ' group. For example, Common, A, A, B gives a BeginGroup only on B.
             If String.Equals(currentGroup, groupname, StringComparison.InvariantCulture) = False Then
-                If String.Equals(currentGroup, Texts.str_Common) = False Then
+                If String.Equals(currentGroup, My.Resources.Strings.str_Common) = False Then
                     cmi.BeginGroup = True
                 End If
 
@@ -186,7 +186,7 @@ Public Module DotNetBarExtensions
                             ElseIf u IsNot Nothing AndAlso cell.Value IsNot Nothing Then
                                 Dim val = CDbl(cell.Value)
                                 Dim ac As UUBase.Common.Math.IAngleConverter = u.AngleConvention
-                                result_item = If(ac Is Nothing, Texts.str_No_Angle_Converter, ac.Format(val, u.isDumpAngle, Nothing, True))
+                                result_item = If(ac Is Nothing, My.Resources.Strings.str_No_Angle_Converter, ac.Format(val, u.isDumpAngle, Nothing, True))
                             Else
                                 result_item = If(cell.Value Is Nothing, String.Empty, cell.Value.ToString())
                             End If

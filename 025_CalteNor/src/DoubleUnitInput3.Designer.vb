@@ -66,7 +66,7 @@ Partial Class DoubleUnitInput3
         'WarningPictureBox
         '
         Me.WarningPictureBox.BackColor = System.Drawing.Color.Transparent
-        Me.WarningPictureBox.Image = Global.CalteNor.My.Resources.Images.error_14x14
+        Me.WarningPictureBox.Image = Global.CalteNor.My.Resources.Resources.error_14x14
         Me.WarningPictureBox.Location = New System.Drawing.Point(3, 3)
         Me.WarningPictureBox.Name = "ErrorProvider"
         Me.WarningPictureBox.Padding = New System.Windows.Forms.Padding(1)
@@ -156,7 +156,7 @@ Partial Class DoubleUnitInput3
         Me.PushButton.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
         Me.PushButton.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
         Me.PushButton.Enabled = False
-        Me.PushButton.Image = Global.CalteNor.My.Resources.Images.calc_value_using_grid_16x16
+        Me.PushButton.Image = Global.CalteNor.My.Resources.Resources.calc_value_using_grid_16x16
         Me.PushButton.Location = New System.Drawing.Point(0, 0)
         Me.PushButton.Name = "m_PushButton"
         Me.PushButton.Shape = New DevComponents.DotNetBar.RoundRectangleShapeDescriptor()

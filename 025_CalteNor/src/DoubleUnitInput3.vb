@@ -129,7 +129,7 @@ Partial Public Class DoubleUnitInput3
 #Region "MinBaseValue"
 
     Public Const PI_MIN_BASE_VALUE As String = "MinBaseValue"
-    Private _minBaseValue As Double
+    Private _minBaseValue As Double = Double.NegativeInfinity
     ''' <summary>
     ''' Minimum base value
     ''' </summary>
@@ -157,7 +157,7 @@ Partial Public Class DoubleUnitInput3
 #Region "MaxBaseValue"
 
     Public Const PI_MAX_BASE_VALUE As String = "MaxBaseValue"
-    Private _maxBaseValue As Double
+    Private _maxBaseValue As Double = Double.PositiveInfinity
     ''' <summary>
     ''' Maximum base value
     ''' </summary>
@@ -770,7 +770,7 @@ Partial Public Class DoubleUnitInput3
     ''' </summary>
     ''' <remarks></remarks>
     <DefaultValue(True)> _
-    Public Property DisplayTrailingZeros() As Boolean
+    Public Property DisplayTrailingZeros() As Boolean Implements IDisplayDecimalsWithUnits.DisplayTrailingZeros
         Get
             Return _showTrailingZeros
         End Get
@@ -1048,11 +1048,11 @@ Partial Public Class DoubleUnitInput3
         If DisplayState = IDisplayErrorHighlight.State.Errors Then
             WarningPictureBox.BackColor = If(IsInputReadOnly, Color.FromArgb(217, 217, 223), Color.White)
             WarningPictureBox.Visible = True
-            WarningPictureBox.Image = Global.CalteNor.My.Resources.Images.error_14x14
+            WarningPictureBox.Image = Global.CalteNor.My.Resources.Resources.error_14x14
             input_textbox.Border.BorderColor = Color.Red
         ElseIf DisplayState = IDisplayErrorHighlight.State.Warnings Then
             WarningPictureBox.Visible = True
-            WarningPictureBox.Image = Global.CalteNor.My.Resources.Images.warning_small_16x16
+            WarningPictureBox.Image = Global.CalteNor.My.Resources.Resources.warning_small_16x16
             input_textbox.Border.BorderColor = Color.Orange
         Else
             WarningPictureBox.Visible = False

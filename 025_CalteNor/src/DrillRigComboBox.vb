@@ -119,7 +119,7 @@ Public Class DrillRigComboBox
 				' These names must match properties of DrillRigListItemObject, which supply the
 				' column values.
 				MyBase.DropDownColumns = propList.ConvertToCsvList()
-				MyBase.DropDownColumnsHeaders = String.Join(Environment.NewLine, New String(){Language.str_Name})
+				MyBase.DropDownColumnsHeaders = String.Join(Environment.NewLine, New String(){My.Resources.Strings.str_Name})
 				MyBase.EnablePopupResize = True
 				AddHandler DataColumnCreated, Sub(sender, e)
 					e.ColumnHeader.Width.AutoSize = True

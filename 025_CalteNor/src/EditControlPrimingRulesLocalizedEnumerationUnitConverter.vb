@@ -107,6 +107,11 @@ End Class
 
     Public Property UnitConverter As UnitConverter
 
+    Public Sub New(ByVal dataMember As [Enum], ByVal unitConverter As UnitConverter)
+        Me.DataMember = dataMember
+        Me.UnitConverter = unitConverter
+    End Sub
+
     Public Const PI_DISPLAY_MEMBER As String = NameOf(DisplayMember)
 
     Public ReadOnly Property DisplayMember() As String

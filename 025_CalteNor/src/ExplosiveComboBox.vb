@@ -206,14 +206,14 @@ Public Class ExplosiveComboBox : Inherits CalteNor.ComboBoxWithRequiredInput
         Me.m_DisplayBaseUnits = displayBaseUnits
 
         Dim columns = New System.Collections.Generic.List(Of String) From {
-                ExplosiveListItemObject.PI_EXPLOSIVE_NAME,
-                ExplosiveListItemObject.PI_EXPLOSIVE_DENSITY,
-                ExplosiveListItemObject.PI_EXPLOSIVE_MANUFACTURER
+                ExplosiveListItemObject.PI_NAME,
+                ExplosiveListItemObject.PI_DENSITY,
+                ExplosiveListItemObject.PI_MANUFACTURER
             }
 
         Me.DropDownColumns = columns.ConvertToCsvList()
         ' The headers must stay in the same order as the columns above.
-        Me.DropDownColumnsHeaders = System.String.Join(Environment.NewLine, Translations.str_Name, Translations.str_Density, Translations.str_Manufacturer)
+        Me.DropDownColumnsHeaders = System.String.Join(Environment.NewLine, My.Resources.Strings.str_Name, My.Resources.Strings.str_Density, My.Resources.Strings.str_Manufacturer)
         Me.EnablePopupResize = True
         Me.DropDownWidth = 480
         Me.DropDownHeight = 250

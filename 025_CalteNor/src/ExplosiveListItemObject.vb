@@ -23,6 +23,10 @@ Public Class ExplosiveListItemObject
     Public Const PI_DENSITY As String = "Density"
     Public Const PI_MANUFACTURER As String = "Manufacturer"
 
+    Public Sub New(ByVal explosive As Explosive)
+        _explosive = explosive
+    End Sub
+
 #Region "Property_Change"
 
     Public Property EmptyExplosiveName() As [String]

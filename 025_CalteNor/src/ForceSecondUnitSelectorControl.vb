@@ -58,45 +58,45 @@ Public Class ForceSecondUnitSelectorControl
         fcpc.TargetIndex = 4
         ' Each step sets TargetIndex on the caller's converter, so it is left at index 1 when this
         ' method returns. Values are rounded to steps of 0.01.
-        Dim txt_mns = String.Format(Strings.str_value_unit, New Rounding(Rounding.RoundingOptions.Common, 0.01).RoundToString(fcpc.ConvertFromBase(base_value)), fcpc.getName(fcpc.TargetIndex))
+        Dim txt_mns = String.Format(My.Resources.Strings.str_value_unit, New Rounding(Rounding.RoundingOptions.Common, 0.01).RoundToString(fcpc.ConvertFromBase(base_value)), fcpc.getName(fcpc.TargetIndex))
         Dim textSize = TextRenderer.MeasureText(txt_mns, Font)
         Dim maxWidth As Integer = textSize.Width
         fcpc.TargetIndex = 5
-        Dim txt_gns = String.Format(Strings.str_value_unit, New Rounding(Rounding.RoundingOptions.Common, 0.01).RoundToString(fcpc.ConvertFromBase(base_value)), fcpc.getName(fcpc.TargetIndex))
+        Dim txt_gns = String.Format(My.Resources.Strings.str_value_unit, New Rounding(Rounding.RoundingOptions.Common, 0.01).RoundToString(fcpc.ConvertFromBase(base_value)), fcpc.getName(fcpc.TargetIndex))
         textSize = TextRenderer.MeasureText(txt_gns, Font)
         maxWidth = Math.Max(textSize.Width, maxWidth)
         fcpc.TargetIndex = 3
-        Dim txt_kns = String.Format(Strings.str_value_unit, New Rounding(Rounding.RoundingOptions.Common, 0.01).RoundToString(fcpc.ConvertFromBase(base_value)), fcpc.getName(fcpc.TargetIndex))
+        Dim txt_kns = String.Format(My.Resources.Strings.str_value_unit, New Rounding(Rounding.RoundingOptions.Common, 0.01).RoundToString(fcpc.ConvertFromBase(base_value)), fcpc.getName(fcpc.TargetIndex))
         textSize = TextRenderer.MeasureText(txt_kns, Font)
         maxWidth = Math.Max(textSize.Width, maxWidth)
         fcpc.TargetIndex = 0
-        Dim txt_ns = String.Format(Strings.str_value_unit, New Rounding(Rounding.RoundingOptions.Common, 0.01).RoundToString(fcpc.ConvertFromBase(base_value)), fcpc.getName(fcpc.TargetIndex))
+        Dim txt_ns = String.Format(My.Resources.Strings.str_value_unit, New Rounding(Rounding.RoundingOptions.Common, 0.01).RoundToString(fcpc.ConvertFromBase(base_value)), fcpc.getName(fcpc.TargetIndex))
         textSize = TextRenderer.MeasureText(txt_ns, Font)
         maxWidth = Math.Max(textSize.Width, maxWidth)
         fcpc.TargetIndex = 2
-        Dim txt_pdls = String.Format(Strings.str_value_unit, New Rounding(Rounding.RoundingOptions.Common, 0.01).RoundToString(fcpc.ConvertFromBase(base_value)), fcpc.getName(fcpc.TargetIndex))
+        Dim txt_pdls = String.Format(My.Resources.Strings.str_value_unit, New Rounding(Rounding.RoundingOptions.Common, 0.01).RoundToString(fcpc.ConvertFromBase(base_value)), fcpc.getName(fcpc.TargetIndex))
         textSize = TextRenderer.MeasureText(txt_pdls, Font)
         maxWidth = Math.Max(textSize.Width, maxWidth)
         fcpc.TargetIndex = 1
-        Dim txt_lbfs = String.Format(Strings.str_value_unit, New Rounding(Rounding.RoundingOptions.Common, 0.01).RoundToString(fcpc.ConvertFromBase(base_value)), fcpc.getName(fcpc.TargetIndex))
+        Dim txt_lbfs = String.Format(My.Resources.Strings.str_value_unit, New Rounding(Rounding.RoundingOptions.Common, 0.01).RoundToString(fcpc.ConvertFromBase(base_value)), fcpc.getName(fcpc.TargetIndex))
         textSize = TextRenderer.MeasureText(txt_lbfs, Font)
         maxWidth = Math.Max(textSize.Width, maxWidth)
         ' The headings are measured too, so labels and buttons share one column width.
-        textSize = TextRenderer.MeasureText(Strings.str_Metric, Font)
+        textSize = TextRenderer.MeasureText(My.Resources.Strings.str_Metric, Font)
         maxWidth = Math.Max(textSize.Width, maxWidth)
-        textSize = TextRenderer.MeasureText(Strings.str_Imperial, Font)
+        textSize = TextRenderer.MeasureText(My.Resources.Strings.str_Imperial, Font)
         maxWidth = Math.Max(textSize.Width, maxWidth)
         ' padding
         maxWidth += 10
         ' The width is the format's first argument and the text its second. For example, a widest
         ' text of 86 px gives 96 after padding.
-        btn_ns.Text = String.Format(Strings.str_span_width_span_span_width_Impulse, maxWidth, txt_ns)
-        btn_mns.Text = String.Format(Strings.str_span_width_span_span_width_Impulse1, maxWidth, txt_mns)
-        btn_gns.Text = String.Format(Strings.str_span_width_span_span_width_Impulse2, maxWidth, txt_gns)
-        btn_kns.Text = String.Format(Strings.str_span_width_span_span_width_Impulse3, maxWidth, txt_kns)
-        btn_lbfs.Text = String.Format(Strings.str_span_width_span_span_width_Impulse4, maxWidth, txt_lbfs)
-        btn_pdls.Text = String.Format(Strings.str_span_width_span_span_width_Impulse5, maxWidth, txt_pdls)
-        lbl_metric.Text = String.Format(Strings.str_span_width_Metric_span_span_width3, maxWidth)
-        lbl_imperial.Text = String.Format(Strings.str_span_width_Imperial_span_span_width3, maxWidth)
+        btn_ns.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Impulse, maxWidth, txt_ns)
+        btn_mns.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Impulse1, maxWidth, txt_mns)
+        btn_gns.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Impulse2, maxWidth, txt_gns)
+        btn_kns.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Impulse3, maxWidth, txt_kns)
+        btn_lbfs.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Impulse4, maxWidth, txt_lbfs)
+        btn_pdls.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Impulse5, maxWidth, txt_pdls)
+        lbl_metric.Text = String.Format(My.Resources.Strings.str_span_width_Metric_span_span_width3, maxWidth)
+        lbl_imperial.Text = String.Format(My.Resources.Strings.str_span_width_Imperial_span_span_width3, maxWidth)
     End Sub
 End Class

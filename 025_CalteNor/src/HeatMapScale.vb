@@ -31,6 +31,10 @@ Public Class HeatMapScale
 
         Private selected_value As Double
 
+        Public Sub New(ByVal value As Double)
+            selected_value = value
+        End Sub
+
         Public ReadOnly Property Value() As Double
             Get
                 Return selected_value

@@ -2,5 +2,7 @@ Public Interface IDisplayDecimals
     ''' <summary>
     ''' This is how many decimals we display in the tables and data views
     ''' </summary>
-    Property RoundToNumberOfDecimals() As Integer
+    Property DisplayedDigits() As Integer
+
+    Property DisplayTrailingZeros() As Boolean
 End Interface

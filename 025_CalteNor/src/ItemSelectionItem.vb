@@ -150,7 +150,7 @@ Public Class LineCapItem
             Me.SubItems.Add(line_cap_container)
         Next
 
-        Me.Text = If(Me.IsStartCap, strings.str_Start_Line_Cap, strings.str_End_Line_Cap)
+        Me.Text = If(Me.IsStartCap, My.Resources.Strings.str_Start_Line_Cap, My.Resources.Strings.str_End_Line_Cap)
         Me.Image = If(Me.IsStartCap, resources.start_cap_16x16, resources.end_cap_16x16)
     End Sub
     Public Function LineCapImage(ByVal line_cap As LineCap, ByVal width As Integer, ByVal height As Integer) As Image

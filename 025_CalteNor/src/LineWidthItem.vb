@@ -52,7 +52,7 @@ Public Class LineWidthItem
         Loop
 
         Dim weightRow As DevComponents.DotNetBar.ItemContainer = New DevComponents.DotNetBar.ItemContainer With {.ItemSpacing = 2, .FixedSize = New System.Drawing.Size(200, 25), .VerticalItemAlignment = eVerticalItemsAlignment.Middle, .BeginGroup = True}
-        weightRow.SubItems.Add(New LabelItem(String.Empty, t.str_Weight) With {.Width = 50, .TextAlignment = StringAlignment.Far})
+        weightRow.SubItems.Add(New LabelItem(String.Empty, My.Resources.Strings.str_Weight) With {.Width = 50, .TextAlignment = StringAlignment.Far})
         Dim weightText As TextBoxItem = New TextBoxItem With {.TextBoxWidth = 50}
         weightText.Text = weightRounding.RoundToString(Me.SelectedLineWeight)
         AddHandler weightText.KeyUp, AddressOf LineWidthEnterPressed

@@ -19,9 +19,8 @@ Imports System.ComponentModel
     ''' </summary>
     Protected Overrides ReadOnly Property ResourceManager As System.Resources.ResourceManager
         Get
-            ' Resource keys given to the constructor are resolved against
-            ' CalteNor_ResourceManager.
-            Return CalteNor_ResourceManager
+            ' Resource keys given to the constructor are resolved against the part's resources.
+            Return My.Resources.ResourceManager
         End Get
     End Property
 

@@ -66,7 +66,7 @@ Public Class OpacityItem
             tempItem.FixedSize = New Size(200, 25)
             tempItem.VerticalItemAlignment = DevComponents.DotNetBar.eVerticalItemsAlignment.Middle
             Dim labelItem As New DevComponents.DotNetBar.LabelItem
-            labelItem.Text = String.Format(h.t.str_TransparentPercentage, i)
+            labelItem.Text = String.Format(My.Resources.Strings.str_TransparentPercentage, i)
             labelItem.Width = 50
             labelItem.TextAlignment = StringAlignment.Far
 
@@ -96,7 +96,7 @@ Public Class OpacityItem
         transparentFieldItem.BeginGroup = True
 
         Dim percentLabel As New DevComponents.DotNetBar.LabelItem
-        percentLabel.Text = h.t.str_Opacity
+        percentLabel.Text = My.Resources.Strings.str_Opacity
         percentLabel.Width = textBoxWidth
         percentLabel.TextAlignment = StringAlignment.Far
         transparentFieldItem.SubItems.Add(percentLabel)

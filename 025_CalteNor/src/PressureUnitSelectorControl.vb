@@ -99,36 +99,36 @@ Partial Public Class PressureUnitSelectorControl
             ' pair, so value and unit name always refer to the same unit. The converter is left at
             ' index 2 when this method returns.
             pressure_converter.TargetIndex = 6
-            text_atmo = String.Format(UUBase.t.be_values_and_units, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.TwoPositions, 0.01).RoundToString(pressure_converter.ConvertFromBase(base_value)), pressure_converter.getName(pressure_converter.TargetIndex))
+            text_atmo = String.Format(My.Resources.Strings.str_value_unit, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.TwoPositions, 0.01).RoundToString(pressure_converter.ConvertFromBase(base_value)), pressure_converter.getName(pressure_converter.TargetIndex))
             ' max_width holds the widest result text, measured in the control's own Font.
             max_width = TextRenderer.MeasureText(text_atmo, Font).Width
 
             pressure_converter.TargetIndex = 1
-            text_bar = String.Format(UUBase.t.be_values_and_units, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.TwoPositions, 0.01).RoundToString(pressure_converter.ConvertFromBase(base_value)), pressure_converter.getName(pressure_converter.TargetIndex))
+            text_bar = String.Format(My.Resources.Strings.str_value_unit, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.TwoPositions, 0.01).RoundToString(pressure_converter.ConvertFromBase(base_value)), pressure_converter.getName(pressure_converter.TargetIndex))
             max_width = Math.Max(TextRenderer.MeasureText(text_bar, Font).Width, max_width)
 
             pressure_converter.TargetIndex = 5
-            text_gpa = String.Format(UUBase.t.be_values_and_units, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.TwoPositions, 0.01).RoundToString(pressure_converter.ConvertFromBase(base_value)), pressure_converter.getName(pressure_converter.TargetIndex))
+            text_gpa = String.Format(My.Resources.Strings.str_value_unit, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.TwoPositions, 0.01).RoundToString(pressure_converter.ConvertFromBase(base_value)), pressure_converter.getName(pressure_converter.TargetIndex))
             max_width = Math.Max(TextRenderer.MeasureText(text_gpa, Font).Width, max_width)
 
             pressure_converter.TargetIndex = 4
-            text_kbar = String.Format(UUBase.t.be_values_and_units, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.TwoPositions, 0.01).RoundToString(pressure_converter.ConvertFromBase(base_value)), pressure_converter.getName(pressure_converter.TargetIndex))
+            text_kbar = String.Format(My.Resources.Strings.str_value_unit, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.TwoPositions, 0.01).RoundToString(pressure_converter.ConvertFromBase(base_value)), pressure_converter.getName(pressure_converter.TargetIndex))
             max_width = Math.Max(TextRenderer.MeasureText(text_kbar, Font).Width, max_width)
 
             pressure_converter.TargetIndex = 3
-            text_kpa = String.Format(UUBase.t.be_values_and_units, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.TwoPositions, 0.01).RoundToString(pressure_converter.ConvertFromBase(base_value)), pressure_converter.getName(pressure_converter.TargetIndex))
+            text_kpa = String.Format(My.Resources.Strings.str_value_unit, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.TwoPositions, 0.01).RoundToString(pressure_converter.ConvertFromBase(base_value)), pressure_converter.getName(pressure_converter.TargetIndex))
             max_width = Math.Max(TextRenderer.MeasureText(text_kpa, Font).Width, max_width)
 
             pressure_converter.TargetIndex = 7
-            text_mpa = String.Format(UUBase.t.be_values_and_units, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.TwoPositions, 0.01).RoundToString(pressure_converter.ConvertFromBase(base_value)), pressure_converter.getName(pressure_converter.TargetIndex))
+            text_mpa = String.Format(My.Resources.Strings.str_value_unit, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.TwoPositions, 0.01).RoundToString(pressure_converter.ConvertFromBase(base_value)), pressure_converter.getName(pressure_converter.TargetIndex))
             max_width = Math.Max(TextRenderer.MeasureText(text_mpa, Font).Width, max_width)
 
             pressure_converter.TargetIndex = 0
-            text_pa = String.Format(UUBase.t.be_values_and_units, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.TwoPositions, 0.01).RoundToString(pressure_converter.ConvertFromBase(base_value)), pressure_converter.getName(pressure_converter.TargetIndex))
+            text_pa = String.Format(My.Resources.Strings.str_value_unit, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.TwoPositions, 0.01).RoundToString(pressure_converter.ConvertFromBase(base_value)), pressure_converter.getName(pressure_converter.TargetIndex))
             max_width = Math.Max(TextRenderer.MeasureText(text_pa, Font).Width, max_width)
 
             pressure_converter.TargetIndex = 2
-            text_psi = String.Format(UUBase.t.be_values_and_units, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.TwoPositions, 0.01).RoundToString(pressure_converter.ConvertFromBase(base_value)), pressure_converter.getName(pressure_converter.TargetIndex))
+            text_psi = String.Format(My.Resources.Strings.str_value_unit, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.TwoPositions, 0.01).RoundToString(pressure_converter.ConvertFromBase(base_value)), pressure_converter.getName(pressure_converter.TargetIndex))
             max_width = Math.Max(TextRenderer.MeasureText(text_psi, Font).Width, max_width)
 
             ' Ten pixels are added to the widest text, so a widest measured width of 120 gives
@@ -137,18 +137,18 @@ Partial Public Class PressureUnitSelectorControl
 
             ' Every button and heading gets the same width, so all results share one column width
             ' whatever their text length.
-            btn_atmo.Text = String.Format(t.str_span_width_span_span_width_Pressure, max_width, text_atmo)
-            btn_bar.Text = String.Format(t.str_span_width_span_span_width_Pressure1, max_width, text_bar)
-            btn_gpa.Text = String.Format(t.str_span_width_span_span_width_Pressure2, max_width, text_gpa)
-            btn_kbar.Text = String.Format(t.str_span_width_span_span_width_Pressure3, max_width, text_kbar)
-            btn_kpa.Text = String.Format(t.str_span_width_span_span_width_Pressure4, max_width, text_kpa)
-            btn_mpa.Text = String.Format(t.str_span_width_span_span_width_Pressure5, max_width, text_mpa)
-            btn_pa.Text = String.Format(t.str_span_width_span_span_width_Pressure6, max_width, text_pa)
-            btn_psi.Text = String.Format(t.str_span_width_span_span_width_Pressure7, max_width, text_psi)
+            btn_atmo.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Pressure, max_width, text_atmo)
+            btn_bar.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Pressure1, max_width, text_bar)
+            btn_gpa.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Pressure2, max_width, text_gpa)
+            btn_kbar.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Pressure3, max_width, text_kbar)
+            btn_kpa.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Pressure4, max_width, text_kpa)
+            btn_mpa.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Pressure5, max_width, text_mpa)
+            btn_pa.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Pressure6, max_width, text_pa)
+            btn_psi.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Pressure7, max_width, text_psi)
 
-            lbl_Pascal.Text = String.Format(t.str_span_width_Pascal_span_span_width, max_width)
-            lbl_bar.Text = String.Format(t.str_span_width_Bar_span_span_width_Details, max_width)
-            lbl_others.Text = String.Format(t.str_span_width_Others_span_span_width, max_width)
+            lbl_Pascal.Text = String.Format(My.Resources.Strings.str_span_width_Pascal_span_span_width, max_width)
+            lbl_bar.Text = String.Format(My.Resources.Strings.str_span_width_Bar_span_span_width_Details, max_width)
+            lbl_others.Text = String.Format(My.Resources.Strings.str_span_width_Others_span_span_width, max_width)
         End If
     End Sub
 #End Region

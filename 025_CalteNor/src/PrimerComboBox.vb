@@ -161,7 +161,7 @@ Public Class PrimerComboBox
         DropDownColumns = columns.ConvertToCsvList()
 
         ' Headers are separated by line breaks and follow the order of the columns above.
-        DropDownColumnsHeaders = String.Join(Environment.NewLine, {Localization.Texts.str_ID1, Localization.Texts.str_Name, Localization.Texts.str_Weight1, Localization.Texts.str_Manufacturer})
+        DropDownColumnsHeaders = String.Join(Environment.NewLine, {My.Resources.Strings.str_ID1, My.Resources.Strings.str_Name, My.Resources.Strings.str_Weight1, My.Resources.Strings.str_Manufacturer})
 
         EnablePopupResize = True
         DropDownWidth = 480

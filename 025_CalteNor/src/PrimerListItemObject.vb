@@ -68,6 +68,10 @@ Public Class PrimerListItemObject
     End Property
 
     Private _Primer As Primer
+
+    Public Sub New(ByVal primer As Primer)
+        _Primer = primer
+    End Sub
     Public ReadOnly Property Primer As Primer
         Get
             Return _Primer

@@ -36,21 +36,21 @@ Public Partial Class SphericalScaledDistanceSelectorControl
             ' Both ConvertFromBase and getName read TargetIndex, so it is set first; the method
             ' leaves it at 1.
             converter.TargetIndex = 0
-            m_cm_value = String.Format(t.SR_STToWithSpaceST, New Rounding(Rounding.RoundingOptions.Normal, 0.01).RoundToString(converter.ConvertFromBase(base_value)), converter.getName(converter.TargetIndex))
+            m_cm_value = String.Format(My.Resources.Strings.SR_STToWithSpaceST, New Rounding(Rounding.RoundingOptions.Normal, 0.01).RoundToString(converter.ConvertFromBase(base_value)), converter.getName(converter.TargetIndex))
             m_cm_width = TextRenderer.MeasureText(m_cm_value, Me.Font).Width
 
             converter.TargetIndex = 1
-            i_ft_value = String.Format(t.SR_STToWithSpaceST, New Rounding(Rounding.RoundingOptions.Normal, 0.01).RoundToString(converter.ConvertFromBase(base_value)), converter.getName(converter.TargetIndex))
+            i_ft_value = String.Format(My.Resources.Strings.SR_STToWithSpaceST, New Rounding(Rounding.RoundingOptions.Normal, 0.01).RoundToString(converter.ConvertFromBase(base_value)), converter.getName(converter.TargetIndex))
             i_ft_width = TextRenderer.MeasureText(i_ft_value, Me.Font).Width
 
             ' One shared width for buttons and headings; measured texts of 84 and 97 pixels give
             ' 107.
             Dim max_width = Math.Max(m_cm_width, i_ft_width) + 10
 
-            btn_metric.Text = String.Format(t.str_span_width_span_span_width_Spherical2, max_width, m_cm_value)
-            btn_imperial.Text = String.Format(t.str_span_width_span_span_width_Spherical3, max_width, i_ft_value)
-            lbl_metric.Text = String.Format(t.str_span_width_Metric_span_span_width9, max_width)
-            lbl_imperial.Text = String.Format(t.str_span_width_Imperial_span_span_width9, max_width)
+            btn_metric.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Spherical2, max_width, m_cm_value)
+            btn_imperial.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Spherical3, max_width, i_ft_value)
+            lbl_metric.Text = String.Format(My.Resources.Strings.str_span_width_Metric_span_span_width9, max_width)
+            lbl_imperial.Text = String.Format(My.Resources.Strings.str_span_width_Imperial_span_span_width9, max_width)
 
         End If
 

@@ -1144,7 +1144,7 @@ continue_handler:
     ''' The link text shows the hide label while the header is visible and the show label otherwise.
     ''' </summary>
     Public Function GetFullTitleWithShowDetails(ByVal href_str As String) As String
-        Return String.Format("<div align=center><b>{0}</b>" & HTMLStrings.str_href_details_div, Me.MainTitle, href_str, _
-                             If(PrimaryGrid.Header.Visible, HTMLStrings.str_hide, HTMLStrings.str_show))
+        Return String.Format("<div align=center><b>{0}</b>" & My.Resources.Strings.str_href_details_div, Me.MainTitle, href_str, _
+                             If(PrimaryGrid.Header.Visible, My.Resources.Strings.str_hide, My.Resources.Strings.str_show))
     End Function
 End Class

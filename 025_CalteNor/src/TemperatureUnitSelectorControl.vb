@@ -35,18 +35,18 @@ Public Class TemperatureUnitSelectorControl
             ' This sets TargetIndex on the caller's converter object, which stays at 1 after
             ' return.
             c_converter.TargetIndex = 0
-            c_text = String.Format(t.str_span_width_span1_span, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.None, 0.01).RoundToString(c_converter.ConvertFromBase(base_value)), c_converter.getName(c_converter.TargetIndex))
+            c_text = String.Format(My.Resources.Strings.str_span_width_span1_span, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.None, 0.01).RoundToString(c_converter.ConvertFromBase(base_value)), c_converter.getName(c_converter.TargetIndex))
             c_x = TextRenderer.MeasureText(c_text, Font).Width
             c_converter.TargetIndex = 1
-            Dim c_text2 As String = String.Format(t.str_span_width_span1_span, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.None, 0.01).RoundToString(c_converter.ConvertFromBase(base_value)), c_converter.getName(c_converter.TargetIndex))
+            Dim c_text2 As String = String.Format(My.Resources.Strings.str_span_width_span1_span, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.None, 0.01).RoundToString(c_converter.ConvertFromBase(base_value)), c_converter.getName(c_converter.TargetIndex))
             Dim c_x2 As Integer = TextRenderer.MeasureText(c_text2, Font).Width
             ' All four texts share one width, the wider text plus 10 px, so they line up: widths
             ' 62 and 71 give 81.
             Dim c_maxx = Math.Max(c_x, c_x2) + 10
-            btn_c.Text = String.Format(t.str_span_width_span_span_width4, c_maxx, c_text)
-            btn_f.Text = String.Format(t.str_span_width_span_span_width5, c_maxx, c_text2)
-            lbl_metric.Text = String.Format(t.str_span_width_Metric_span_span_width5, c_maxx)
-            lbl_imperial.Text = String.Format(t.str_span_width_Imperial_span_span_width5, c_maxx)
+            btn_c.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width4, c_maxx, c_text)
+            btn_f.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width5, c_maxx, c_text2)
+            lbl_metric.Text = String.Format(My.Resources.Strings.str_span_width_Metric_span_span_width5, c_maxx)
+            lbl_imperial.Text = String.Format(My.Resources.Strings.str_span_width_Imperial_span_span_width5, c_maxx)
         End If
     End Sub
 End Class

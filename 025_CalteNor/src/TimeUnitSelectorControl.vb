@@ -26,17 +26,17 @@ Public Class TimeUnitSelectorControl
         If base_value.IsNaNOrZero Then c_converter = Nothing
         If c_converter IsNot Nothing Then
             c_converter.TargetIndex = 1
-            Dim c_text As String = String.Format(t.str_span_width_span1_span, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.None, 0.01).RoundToString(c_converter.ConvertFromBase(base_value)), c_converter.getName(c_converter.TargetIndex))
+            Dim c_text As String = String.Format(My.Resources.Strings.str_span_width_span1_span, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.None, 0.01).RoundToString(c_converter.ConvertFromBase(base_value)), c_converter.getName(c_converter.TargetIndex))
             Dim c_x = TextRenderer.MeasureText(c_text, Font).Width
             ' TargetIndex is set on the caller's converter object and stays at 0 after return.
             c_converter.TargetIndex = 0
-            Dim c_text2 As String = String.Format(t.str_span_width_span1_span, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.None, 0.01).RoundToString(c_converter.ConvertFromBase(base_value)), c_converter.getName(c_converter.TargetIndex))
+            Dim c_text2 As String = String.Format(My.Resources.Strings.str_span_width_span1_span, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.None, 0.01).RoundToString(c_converter.ConvertFromBase(base_value)), c_converter.getName(c_converter.TargetIndex))
             Dim c_x2 = TextRenderer.MeasureText(c_text2, Font).Width
             ' Both buttons and the label share the wider text width plus 10 px so they line up.
             Dim c_maxx = Math.Max(c_x, c_x2) + 10
-            btn_ms.Text = String.Format(t.str_span_width_span_span_width_Time, c_maxx, c_text)
-            btn_sec.Text = String.Format(t.str_span_width_span_span_width_Time1, c_maxx, c_text2)
-            lbl_metric.Text = String.Format(t.str_span_width_Unit_span_span_width1, c_maxx)
+            btn_ms.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Time, c_maxx, c_text)
+            btn_sec.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Time1, c_maxx, c_text2)
+            lbl_metric.Text = String.Format(My.Resources.Strings.str_span_width_Unit_span_span_width1, c_maxx)
         End If
     End Sub
 End Class

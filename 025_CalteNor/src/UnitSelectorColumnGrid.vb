@@ -192,7 +192,7 @@ Partial Public Class UnitSelectorColumnGrid
     ''' Hidden from designer serialization, so the value must be set in code at runtime.
     ''' </summary>
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Property DisplayUnitSelector As Boolean
+    Public Property DisplayUnitSelector As Boolean Implements IProdiveUnitSelection.DisplayUnitSelector
         Get
             Return mDisplayUnitSelector
         End Get

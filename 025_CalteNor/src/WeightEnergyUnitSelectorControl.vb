@@ -75,16 +75,16 @@ Public Class WeightEnergyUnitSelectorControl
 
             ' Every button and both labels get the same width so the metric and imperial columns
             ' line up. The width goes in as argument 0 and the text as argument 1.
-            btn_calpg.Text = String.Format(My.t.str_span_width_span_span_width_Weight6, l_max_width, str_kcalpg)
-            btn_mjpkg.Text = String.Format(My.t.str_span_width_span_span_width_Weight7, l_max_width, str_mjpkg)
-            btn_kcalplb.Text = String.Format(My.t.str_span_width_span_span_width_Weight8, l_max_width, str_kcalplb)
+            btn_calpg.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Weight6, l_max_width, str_kcalpg)
+            btn_mjpkg.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Weight7, l_max_width, str_mjpkg)
+            btn_kcalplb.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Weight8, l_max_width, str_kcalplb)
 
-            btn_jpg.Text = String.Format(My.t.str_span_width_span_span_width_Weight9, l_max_width, str_jpg)
-            btn_mjptonne.Text = String.Format(My.t.str_span_width_span_span_width_Weight10, l_max_width, str_mjptonne)
-            btn_kcalpton.Text = String.Format(My.t.str_span_width_span_span_width_Weight11, l_max_width, str_kcalptonne)
+            btn_jpg.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Weight9, l_max_width, str_jpg)
+            btn_mjptonne.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Weight10, l_max_width, str_mjptonne)
+            btn_kcalpton.Text = String.Format(My.Resources.Strings.str_span_width_span_span_width_Weight11, l_max_width, str_kcalptonne)
 
-            lbl_metric.Text = String.Format(My.t.str_span_width_Metric_span_span_width, l_max_width)
-            lbl_imperial.Text = String.Format(My.t.str_span_width_Imperial_span_span_width, l_max_width)
+            lbl_metric.Text = String.Format(My.Resources.Strings.str_span_width_Metric_span_span_width, l_max_width)
+            lbl_imperial.Text = String.Format(My.Resources.Strings.str_span_width_Imperial_span_span_width, l_max_width)
         End If
     End Sub
 End Class

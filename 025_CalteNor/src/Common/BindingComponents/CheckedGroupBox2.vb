@@ -105,6 +105,18 @@ Partial Public Class CheckedGroupBox2
     End Sub
 
     ''' <summary>
+    ''' The title check box sits at the top left over the border; it enables the group's other
+    ''' controls while checked.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+        CheckBox = New CheckBox() With {.AutoSize = True, .Location = New Point(8, 0)}
+        Controls.Add(CheckBox)
+        AddHandler CheckBox.CheckedChanged, AddressOf CheckBox_CheckedChanged
+        AddHandler Load, Sub(sender, e) cgb_Load()
+    End Sub
+
+    ''' <summary>
     ''' The border starts half the check box height down so its top line runs through the middle of
     ''' the title; a check box 20 pixels high starts the border at y = 10 and makes it 10 pixels
     ''' shorter.

@@ -13,6 +13,14 @@ Partial Public Class DoubleDelimitedMinMaxComparer
     <DisplayName("Maximum Value")> _
     Public Property MaximumValue As Double
 
+    Public Sub New()
+    End Sub
+
+    Public Sub New(ByVal minimum As Double, ByVal maximum As Double)
+        MinimumValue = minimum
+        MaximumValue = maximum
+    End Sub
+
     'Compares the delimited list of doubles being passed in to see if they are within the min/max
     Public Function Compare(ByVal delimited_list As String) As String
         Dim user_entered_values As List(Of Double)

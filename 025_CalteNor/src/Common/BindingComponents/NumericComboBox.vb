@@ -199,7 +199,7 @@ Namespace Common.BindingComponents
     ''' Rewrites the text and the list strings in the chosen units. The stored value stays in base
     ''' units.
     ''' </summary>
-    Public Sub UpdateUnits(ByVal is_baseunit As Boolean)
+    Public Sub UpdateUnits(ByVal is_baseunit As Boolean) Implements IUnitDisplay.UpdateUnits
 
       If is_baseunit = display_baseunits Then
 

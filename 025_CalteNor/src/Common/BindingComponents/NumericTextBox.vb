@@ -42,7 +42,7 @@ Public Class NumericTextBox
 
 #Region "Methods..."
 
-    Protected Overridable Sub ValidatingHandler(ByVal sender As Object, ByVal e As CancelEventArgs)
+    Protected Overridable Sub ValidatingHandler(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Validating
         Dim dblValue As Double
 
         If Not ValidatingEventHandler.CancelValidatingEvent(Me.Text) Then

@@ -3,6 +3,26 @@ Namespace Common.BindingComponents
     Partial Class StromaTextbox
         Inherits System.Windows.Forms.TextBox
 
+        <System.Diagnostics.DebuggerNonUserCode()> _
+        Public Sub New(ByVal container As System.ComponentModel.IContainer)
+            MyClass.New()
+
+            'Required for Windows.Forms Class Composition Designer support
+            If (container IsNot Nothing) Then
+                container.Add(Me)
+            End If
+
+        End Sub
+
+        <System.Diagnostics.DebuggerNonUserCode()> _
+        Public Sub New()
+            MyBase.New()
+
+            'This call is required by the Component Designer.
+            InitializeComponent()
+
+        End Sub
+
         <System.Diagnostics.DebuggerNonUserCode()>
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
             Try

@@ -31,7 +31,7 @@ Public Class UnitNumericDelimitedTextbox
     ''' <remarks></remarks>
     Public Property Units As UnitConverter Implements IUnitDisplay.Units
 
-    Public Overrides Property Value As Double
+    Public Overrides Property Value As Double Implements IUnitDisplay.Value
         Get
             Return Double.NaN
         End Get

@@ -166,7 +166,7 @@ Partial Public Class UnitNumericDisplayTextbox
   End Property
 
   <ComponentModel.Browsable(False)> _
-     Public ReadOnly Property CurrentValue() As Double Implements IUnitDisplay.CurrentValue
+     Public ReadOnly Property CurrentValue() As Double
     Get
       ' Value is held in base units; it is converted to the display unit only when
       ' DisplayBaseUnits is False and a converter is set.
@@ -190,7 +190,7 @@ Partial Public Class UnitNumericDisplayTextbox
   End Property
 
   <ComponentModel.Browsable(False)> _
-   Public ReadOnly Property CurrentUnit() As String Implements IUnitDisplay.CurrentUnit
+   Public ReadOnly Property CurrentUnit() As String
     Get
       If Units Is Nothing Then
         Return Me.DefaultUnit

@@ -74,7 +74,7 @@ Namespace Common.BindingComponents
         Public Property Units As UnitConverter Implements IUnitDisplay.Units
 
 #Region " Value "
-        Public Overrides Property Value As Double
+        Public Overrides Property Value As Double Implements IUnitDisplay.Value
             Get
                 Return _Value
             End Get
@@ -98,7 +98,7 @@ Namespace Common.BindingComponents
 
 #Region " UpdateUnits "
 
-        Public Sub UpdateUnits(is_baseunit As Boolean)
+        Public Sub UpdateUnits(is_baseunit As Boolean) Implements IUnitDisplay.UpdateUnits
             ' This does nothing when the mode is unchanged. _Value stays in base units, and only
             ' the text is redrawn.
             If is_baseunit <> DisplayBaseUnits Then

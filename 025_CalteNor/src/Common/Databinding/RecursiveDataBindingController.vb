@@ -27,6 +27,20 @@ Partial Public Class RecursiveDataBindingController
 
     Private _disposed As Boolean
 
+    Public Sub New(ByVal boundObject As INotifyPropertyChanged)
+        Me.New(boundObject.GetType(), boundObject)
+    End Sub
+
+    ''' <summary>
+    ''' Binds to properties of boundType; the object may be Nothing until it is assigned.
+    ''' </summary>
+    Public Sub New(ByVal boundType As Type, ByVal boundObject As INotifyPropertyChanged)
+        _boundType = boundType
+        _boundObject = boundObject
+        _childRecursiveBindingControllers = New Dictionary(Of String, RecursiveDataBindingController)
+        _componentDatabindings = New List(Of DataBinding)
+    End Sub
+
     ''' <summary>
     ''' Functionality to handle control updating when object hierarchy changes.
     ''' </summary>
@@ -262,6 +276,15 @@ Partial Public Class RecursiveDataBindingController
 
         Private _controlPropertyInfo As PropertyInfo
         Private _dataPropertyInfo As PropertyInfo
+
+        Public Sub New(ByVal control As Control, ByVal controlProperty As String, ByVal boundObject As INotifyPropertyChanged, ByVal dataProperty As String, ByVal shouldToggleEnabledWhenReassigned As Boolean)
+            _control = control
+            _controlProperty = controlProperty
+            _dataProperty = dataProperty
+            _shouldToggleEnabledWhenReassigned = shouldToggleEnabledWhenReassigned
+            _controlPropertyInfo = control.GetType.GetProperty(controlProperty)
+            DataSource = boundObject
+        End Sub
 
         Public WriteOnly Property DataSource() As INotifyPropertyChanged
             Set(ByVal value As INotifyPropertyChanged)

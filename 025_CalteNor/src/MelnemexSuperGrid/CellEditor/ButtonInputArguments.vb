@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 
-Namespace MelnemexSuperGrid.CellEditor
+Namespace StromaSuperGrid.CellEditor
 <LicenseProvider(GetType(Licensing.ComponentLicenseProvider))> Public Class ButtonInputArguments
 
     ''' <summary>

@@ -1,7 +1,7 @@
 Imports DevComponents.DotNetBar.SuperGrid
 Imports System.ComponentModel
 
-Namespace MelnemexSuperGrid.CellEditor
+Namespace StromaSuperGrid.CellEditor
 <LicenseProvider(GetType(Licensing.ComponentLicenseProvider))> Public Class CellDatePicker
     Inherits GridDateTimePickerEditControl
 

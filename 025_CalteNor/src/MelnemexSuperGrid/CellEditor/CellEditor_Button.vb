@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports DevComponents.DotNetBar.SuperGrid
 Imports DevComponents.DotNetBar
 
-Namespace MelnemexSuperGrid.CellEditor
+Namespace StromaSuperGrid.CellEditor
 <LicenseProvider(GetType(Licensing.ComponentLicenseProvider))> Public Class CellEditor_Button
     Inherits GridButtonXEditControl
 

@@ -6,7 +6,7 @@ Imports UUBase.Common.Math.Units
 Imports UUBase.Common.Math.Extensions
 Imports UUBase.Common.BindingList
 
-Namespace MelnemexSuperGrid.CellEditor
+Namespace StromaSuperGrid.CellEditor
     ''' <summary>
     ''' Drop-down editor that lists only the items whose filter property equals the edited row's,
     ''' disables flagged items, formats Double values and locks per row.
@@ -97,7 +97,7 @@ Namespace MelnemexSuperGrid.CellEditor
             Catch ex As MissingMemberException
                 ' A configured property name that the item type lacks ends up here and is rethrown
                 ' with a common message.
-                Throw New Exception(My.Messages.Common_DataBinding_MissingMemberException)
+                Throw New Exception(My.Resources.Common_DataBinding_MissingMemberException)
             End Try
         End Sub
 

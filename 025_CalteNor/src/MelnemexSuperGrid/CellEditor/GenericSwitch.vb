@@ -2,7 +2,7 @@ Imports DevComponents.DotNetBar.SuperGrid
 Imports DevComponents.DotNetBar.Controls
 Imports System.Drawing
 
-Namespace MelnemexSuperGrid.CellEditor
+Namespace StromaSuperGrid.CellEditor
     Public Class GenericSwitch
         Inherits GridSwitchButtonEditControl
 

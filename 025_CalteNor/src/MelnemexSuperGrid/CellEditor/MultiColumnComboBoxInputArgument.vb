@@ -5,7 +5,7 @@ Imports UUBase.Common.Math.Units
 Imports UUBase.Common.Math.Extensions
 Imports UUBase.Common.BindingList
 
-Namespace MelnemexSuperGrid.CellEditor
+Namespace StromaSuperGrid.CellEditor
     ''' <summary>
     ''' Carries the settings for the drop-down editor. Every property name here is read by name at
     ''' run time, so it must exist on the items it is applied to.

@@ -3,7 +3,7 @@ Imports DevComponents.DotNetBar.Controls
 Imports System.ComponentModel
 Imports System.Drawing
 
-Namespace MelnemexSuperGrid.Columns
+Namespace StromaSuperGrid.Columns
     Partial Public Class ColumnButton
         Inherits GridColumn
         Public Event OnButtonPressed As OnButtonPressedEventHandler

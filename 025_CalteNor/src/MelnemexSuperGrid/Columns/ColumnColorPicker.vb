@@ -1,7 +1,7 @@
 Imports DevComponents.DotNetBar.SuperGrid
 Imports DevComponents.DotNetBar.Controls
 
-Namespace MelnemexSuperGrid.Columns
+Namespace StromaSuperGrid.Columns
     ''' <summary>
     ''' Adds no members, so it behaves like a plain GridColumn.
     ''' </summary>

@@ -1109,5 +1109,40 @@ Namespace My.Resources
                 Return ResourceManager.GetString("str_Yes", resourceCulture)
             End Get
         End Property
+        Friend Shared ReadOnly Property SR_STToWithSpaceST() As String
+            Get
+                Return ResourceManager.GetString("SR_STToWithSpaceST", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property str_Common() As String
+            Get
+                Return ResourceManager.GetString("str_Common", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property str_TransparentPercentage() As String
+            Get
+                Return ResourceManager.GetString("str_TransparentPercentage", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property str_convert_value_and_text() As String
+            Get
+                Return ResourceManager.GetString("str_convert_value_and_text", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property str_span_width_span1_span() As String
+            Get
+                Return ResourceManager.GetString("str_span_width_span1_span", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property str_value_unit() As String
+            Get
+                Return ResourceManager.GetString("str_value_unit", resourceCulture)
+            End Get
+        End Property
     End Class
 End Namespace

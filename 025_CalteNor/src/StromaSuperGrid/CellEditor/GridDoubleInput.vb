@@ -522,5 +522,16 @@ Namespace StromaSuperGrid.CellEditor
         Public DisplayTrailingZeros As Boolean
         Public ForceShow0Value As Boolean
 
+        Public Sub New(ByVal unitConverter As UnitConverter, ByVal displayBaseUnits As Boolean, ByVal roundingProvider As UUBase.Common.Math.Rounding, ByVal ignoreText As String, ByVal displayTrailingZeros As Boolean, ByVal forceShow0Value As Boolean, ByVal minimumValue As Double, ByVal maximumValue As Double)
+            Me.UnitConverter = unitConverter
+            DisplayBaseUntis = displayBaseUnits
+            Me.RoundingProvider = roundingProvider
+            Me.IgnoreText = ignoreText
+            Me.DisplayTrailingZeros = displayTrailingZeros
+            Me.ForceShow0Value = forceShow0Value
+            Me.MinimumValue = minimumValue
+            Me.MaximumValue = maximumValue
+        End Sub
+
     End Class
 End Namespace

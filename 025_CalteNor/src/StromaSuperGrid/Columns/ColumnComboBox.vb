@@ -202,7 +202,7 @@ Namespace StromaSuperGrid.Columns
         Public Sub New(text As String, dataSource As BindingList(Of Object))
             MyBase.New(text)
             _datasource = dataSource
-            MyBase.EditorType = GetType(CalteNor.StromaSuperGrid.CellEditor.MultiColumnComboBox)
+            MyBase.EditorType = GetType(CalteNor.StromaSuperGrid.CellEditor.CellEditor_MultiColumnComboBox)
             UpdateEditorParams()
         End Sub
 

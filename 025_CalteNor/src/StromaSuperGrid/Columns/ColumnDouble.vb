@@ -229,7 +229,7 @@ Namespace StromaSuperGrid.Columns
             Else
                 ' The resource format receives the header text as argument 0 and the base or
                 ' target unit as argument 1.
-                MyBase.HeaderText = String.Format(AltResources.GetString("Supergrid_Headers_Units_General"), Me._headerTextWithoutUnits, If(Me._displayBaseUnits, Me._uc.BaseUnit, Me._uc.TargetUnit))
+                MyBase.HeaderText = String.Format(My.Resources.ResourceManager.GetString("Supergrid_Headers_Units_General"), Me._headerTextWithoutUnits, If(Me._displayBaseUnits, Me._uc.BaseUnit, Me._uc.TargetUnit))
             End If
         End Sub
 

@@ -1,0 +1,47 @@
+Imports UUBase.Common.Math.Units
+
+''' <summary>
+''' A grid column of decimal values that carry a unit: the digits settings of GridColumnDecimals plus
+''' the unit converter and the unit the values are shown in. Subclasses rebuild their editors from
+''' these in RefreshEditors.
+''' </summary>
+Public MustInherit Class GridColumnDecimalWithUnits
+    Inherits GridColumnDecimals
+    Implements IDisplayDecimalsWithUnits
+
+    Private _unitConverter As UnitConverter
+
+    Public Property UnitConverter As UnitConverter Implements IDisplayDecimalsWithUnits.UnitConverter
+        Get
+            Return _unitConverter
+        End Get
+        Set(ByVal value As UnitConverter)
+            If value Is _unitConverter Then Exit Property
+            _unitConverter = value
+            RefreshEditors()
+            OnPropertyChanged("UnitConverter")
+        End Set
+    End Property
+
+    ''' <summary>The index of the unit the values are shown in; 0 without a converter.</summary>
+    Public Property DisplayUnit As Integer Implements IDisplayDecimalsWithUnits.DisplayUnit
+        Get
+            If _unitConverter Is Nothing Then Return 0
+            Return _unitConverter.TargetIndex
+        End Get
+        Set(ByVal value As Integer)
+            If _unitConverter Is Nothing OrElse value = _unitConverter.TargetIndex Then Exit Property
+            _unitConverter.TargetIndex = value
+            RefreshEditors()
+            OnPropertyChanged("DisplayUnit")
+        End Set
+    End Property
+
+    Public ReadOnly Property DisplayUnitString As String Implements IDisplayDecimalsWithUnits.DisplayUnitString
+        Get
+            If _unitConverter Is Nothing Then Return String.Empty
+            Return _unitConverter.getName(DisplayUnit)
+        End Get
+    End Property
+
+End Class
