@@ -6,7 +6,7 @@ Imports UUBase.Common.Math.Geometry
 Imports Quads
 Imports System.ComponentModel
 
-Namespace CAD
+Namespace UU_CAD
 ''' <summary>
 ''' Drawable item built once into a named Block and shown through a BlockReference. A second, sliced
 ''' block is built on demand for the cut view. Draw* helpers only work while drawEntity or

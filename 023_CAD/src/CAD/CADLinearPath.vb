@@ -8,7 +8,7 @@ Imports System.IO
 Imports Serilog
 
 
-Namespace CAD
+Namespace UU_CAD
 Public Class CADLinearPath
     Inherits PiecewiseLinearPath3
     Implements ILocalCADEntity

@@ -4,7 +4,7 @@ Imports System.IO
 Imports calmeZo.Aegis.Base
 Imports UUBase.Common.Math.Geometry
 Imports UUBase.Common.ObjectStyles
-Namespace CAD
+Namespace UU_CAD
 ''' <summary>
 ''' this is a basic implementation of a mesh. It is not linked to the database. It has no identifier.
 ''' </summary>
@@ -26,6 +26,13 @@ Partial Public Class CADMesh
     End Property
 
     Partial Public Class CleaningResults
+        Public Sub New(removedTriangles As Integer, removedVertices As Integer, fixedNormals As Integer, normalsFlipped As Boolean)
+            NumberOfRemovedTriangles = removedTriangles
+            NumberOfRemovedVertices = removedVertices
+            NumberOfFixedNormals = fixedNormals
+            MeshNormalsFlipped = normalsFlipped
+        End Sub
+
         Public Property NumberOfRemovedTriangles As Integer
         Public Property NumberOfRemovedVertices As Integer
         Public Property NumberOfFixedNormals As Integer
@@ -39,6 +46,40 @@ Partial Public Class CADMesh
 
     Private dd_origin As Point3
     Private CLASS_CONSTANT As Integer
+
+    Public Sub New(ByVal mesh As UUBase.Common.Math.Geometry.Mesh, ByVal color As Drawing.Color)
+        MyBase.New(mesh)
+        Initialize(color)
+    End Sub
+
+    Public Sub New(ByVal mesh As devDept.Eyeshot.Entities.Mesh, ByVal color As Drawing.Color)
+        GetUpdatedFromDevDeptMesh(mesh)
+        Initialize(color)
+    End Sub
+
+    ''' <summary>
+    ''' Reads a mesh written by writeToStream.
+    ''' </summary>
+    Public Sub New(ByVal inputStream As IO.Stream)
+        MyBase.New(inputStream)
+        Dim reader = New BinaryReader(inputStream)
+        CLASS_CONSTANT = reader.ReadInt32()
+        Initialize(Drawing.Color.FromArgb(reader.ReadByte(), reader.ReadByte(), reader.ReadByte(), reader.ReadByte()))
+        If reader.ReadBoolean() Then _reportStyle = New PolygonStyle(inputStream)
+    End Sub
+
+    ''' <summary>
+    ''' A new mesh is shown, at normal intensity, in its colour, with its vertices at their own
+    ''' coordinates.
+    ''' </summary>
+    Private Sub Initialize(ByVal color As Drawing.Color)
+        dd_origin = Point3.Origin
+        _color = color
+        MyBase.ImportedColor = color
+        _intensity = Intensity.Normal
+        _visible = True
+        _volume = Double.NaN
+    End Sub
 
 #Region "Properties"
     Public Const SELECTED_PROPERTY_IDENTIFIER As String = "Selected"

@@ -7,9 +7,9 @@ Imports UUBase.Common.Math.Geometry.Plane3Extensions
 Imports UUBase.Common.Math.Geometry.Point3Extensions
 Imports UUBase.Serialization
 Imports System.Runtime.CompilerServices
-Imports CAD.Serialization
+Imports UU_CAD.Serialization
 
-Namespace CAD
+Namespace UU_CAD
 Partial Public Class CADPlane
     Implements ILocalCADEntity, INotifyPropertyChanged
 
@@ -17,6 +17,20 @@ Partial Public Class CADPlane
     ''' This copies another plane's state. The Plane3 is a new instance built from the normal and d,
     ''' but the viewing rectangle is the same shared instance.
     ''' </summary>
+    Public Sub New()
+    End Sub
+
+    Public Sub New(plane As Plane3, color As Color, visible As Boolean, width As Double, height As Double, midpoint As Point3, rotation As Double)
+        _plane = plane
+        _color = color
+        _visible = visible
+        ' The viewing rectangle's corners, its sides turned by rotation about the plane's normal.
+        Dim frame As New CoordinatePlane3(plane)
+        Dim w = (width / 2) * frame.normal.Rotate(rotation, frame.uVector)
+        Dim h = (height / 2) * frame.normal.Rotate(rotation, frame.vVector)
+        CreateViewingQuadFromPoints(midpoint - w - h, midpoint + w - h, midpoint + w + h, midpoint - w + h)
+    End Sub
+
     Protected Sub Load(cad_plane As CADPlane)
         _plane = New UUBase.Common.Math.Geometry.Plane3(cad_plane.Plane.normal, cad_plane.Plane.d)
         ViewingRectangle = cad_plane.ViewingRectangle

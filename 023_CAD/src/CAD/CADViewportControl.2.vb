@@ -8,7 +8,7 @@ Imports UUBase.Common.DataStructures
 Imports System.ComponentModel
 Imports UUBase.Common.Math.Units
 
-Namespace CAD
+Namespace UU_CAD
 Partial Public Class CADViewportControl
 	Inherits UserControl
 	Implements INotifyPropertyChanged, IBaseOrTargetUnit
@@ -19,7 +19,7 @@ Partial Public Class CADViewportControl
 
 #Region "Eyeshot regen "
 
-	Private Sub RegenerateEntities(sender As Object, e As EventArgs)
+	Private Sub RegenerateEntities(sender As Object, e As EventArgs) Handles CADViewport.AboutToDraw
 
 		If _cadEntities.Count > 0 Then
 

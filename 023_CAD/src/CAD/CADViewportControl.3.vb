@@ -4,7 +4,7 @@ Imports devDept.Eyeshot.Entities
 Imports UUBase.Common.DataStructures
 Imports UUBase.Common.Math.Units
 
-Namespace CAD
+Namespace UU_CAD
 Partial Public Class CADViewportControl
     Inherits UserControl
     Implements INotifyPropertyChanged, IBaseOrTargetUnit
@@ -55,13 +55,13 @@ Partial Public Class CADViewportControl
 
     Private Sub OnMeshElementPropertyChanged(e As Object, x As ObservableCollectionWithElementPropertyChanged(Of CADMesh).ElementPropertyChangedEventArgs)
         Select Case x.PropertyName
-            Case NameOf(CADMesh.VisibleOnCanvasChangedNotifiesSnapys)
+            Case "VisibleOnCanvasChangedNotifiesSnapys"
                 _isNavigating = True
             Case NameOf(CADMesh.Visible)
                 ' Only hiding sets the flag. Showing a mesh again just redraws.
                 If Not x.Element.Visible Then _isNavigating = True
             ' Rotation needs no extra state. The Invalidate below is enough.
-            Case NameOf(CADMesh.Rotation)
+            Case "Rotation"
         End Select
         CADViewport.Invalidate()
     End Sub
@@ -159,10 +159,10 @@ Partial Public Class CADViewportControl
 
     Private Sub OnPathElementPropertyChanged(e As Object, x As ObservableCollectionWithElementPropertyChanged(Of CADLinearPath).ElementPropertyChangedEventArgs)
         Select Case x.PropertyName
-            Case NameOf(CADLinearPath.VisibleOnCanvasChangedNotifiesSnapys)
+            Case "VisibleOnCanvasChangedNotifiesSnapys"
                 _isNavigating = True
-            ' NameOf gives only the text "Rotation", so this matches a path property of that name.
-            Case NameOf(CADMesh.Rotation)
+            ' The name "Rotation" matches a path property of that name.
+            Case "Rotation"
         End Select
         CADViewport.Invalidate()
     End Sub
@@ -231,7 +231,7 @@ Partial Public Class CADViewportControl
 
     Private Sub OnPlaneElementPropertyChanged(e As Object, x As ObservableCollectionWithElementPropertyChanged(Of CADPlane).ElementPropertyChangedEventArgs)
         Select Case x.PropertyName
-            Case NameOf(CADPlane.VisibleOnCanvasChangedNotifiesSnapys)
+            Case "VisibleOnCanvasChangedNotifiesSnapys"
                 _isNavigating = True
         End Select
         CADViewport.Invalidate()

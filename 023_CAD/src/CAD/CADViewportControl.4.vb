@@ -7,7 +7,7 @@ Imports UUBase.Common.Math.Geometry
 Imports UUBase.Common.DataStructures
 Imports Localization
 #End Region
-Namespace CAD
+Namespace UU_CAD
 Partial Public Class CADViewportControl
     Inherits UserControl
 
@@ -193,7 +193,7 @@ Partial Public Class CADViewportControl
             ' The handler is copied to a local first, so an unsubscribe between the Nothing check
             ' and Invoke cannot leave a null delegate. The event fires only on a real change,
             ' because of the guard above.
-            Dim handler As WorkingPlaneLockStateChangedEventHandler = _workingPlaneLockStateChanged
+            Dim handler As WorkingPlaneLockStateChangedEventHandler = WorkingPlaneLockStateChangedEvent
             If handler IsNot Nothing Then
                 handler.Invoke(Me, New EventArgs())
             End If

@@ -6,7 +6,7 @@ Imports devDept.Graphics
 Imports Features
 Imports Localization
 
-Namespace CAD
+Namespace UU_CAD
 Partial Public Class CADViewportControl
     Inherits UserControl
 
@@ -77,7 +77,7 @@ Partial Public Class CADViewportControl
                 Me.UpdateDisplayMode()
                 ' The handler is copied to a local before the null check, so an unsubscribe
                 ' between the check and the call cannot leave a null delegate to invoke.
-                Dim ccPropertyChanged As PropertyChangedEventHandler = Me._propertyChangedHandler
+                Dim ccPropertyChanged As PropertyChangedEventHandler = Me.PropertyChangedEvent
                 If (ccPropertyChanged IsNot Nothing) Then
                     ccPropertyChanged.Invoke(Me, New PropertyChangedEventArgs(StringLookup.sn(368)))
                 End If
@@ -94,7 +94,7 @@ Partial Public Class CADViewportControl
             If Me._drawSurfaceEnabled <> value Then
                 Me._drawSurfaceEnabled = value
                 Me.UpdateDisplayMode()
-                Dim ccPropertyChanged As PropertyChangedEventHandler = Me._propertyChangedHandler
+                Dim ccPropertyChanged As PropertyChangedEventHandler = Me.PropertyChangedEvent
                 If (ccPropertyChanged IsNot Nothing) Then
                     ccPropertyChanged.Invoke(Me, New PropertyChangedEventArgs(StringLookup.sn(372)))
                 End If
@@ -118,7 +118,7 @@ Partial Public Class CADViewportControl
                     Me.CADViewport.Backface = New BackfaceSettings(CType(1, backfaceColorMethodType), System.Drawing.Color.Gray)
                 End If
                 Me.CADViewport.Invalidate()
-                Dim ccPropertyChanged As PropertyChangedEventHandler = Me._propertyChangedHandler
+                Dim ccPropertyChanged As PropertyChangedEventHandler = Me.PropertyChangedEvent
                 If (ccPropertyChanged IsNot Nothing) Then
                     ccPropertyChanged.Invoke(Me, New PropertyChangedEventArgs(StringLookup.sn(376)))
                 End If
@@ -140,7 +140,7 @@ Partial Public Class CADViewportControl
                 For i = 0 To dmsArray.Length - 1
                     dmsArray(i).ShowEdges = Me._edgesEnabled
                 Next
-                Dim ccPropertyChanged As PropertyChangedEventHandler = Me._propertyChangedHandler
+                Dim ccPropertyChanged As PropertyChangedEventHandler = Me.PropertyChangedEvent
                 If (ccPropertyChanged IsNot Nothing) Then
                     ccPropertyChanged.Invoke(Me, New PropertyChangedEventArgs(StringLookup.sn(380)))
                 End If
@@ -163,7 +163,7 @@ Partial Public Class CADViewportControl
                 Else
                     CADViewport.Rendered.ShadowMode = shadowType.None
                 End If
-                Dim ccPropertyChanged As PropertyChangedEventHandler = Me._propertyChangedHandler
+                Dim ccPropertyChanged As PropertyChangedEventHandler = Me.PropertyChangedEvent
                 If (ccPropertyChanged IsNot Nothing) Then
                     ccPropertyChanged.Invoke(Me, New PropertyChangedEventArgs(StringLookup.sn(384)))
                 End If
@@ -202,7 +202,7 @@ Partial Public Class CADViewportControl
             If (Me._renderingQuality <> value) Then
                 Me._renderingQuality = value
                 Me.ApplyRenderingQuality(Me._renderingQuality)
-                Dim ccPropertyChanged As PropertyChangedEventHandler = Me._propertyChangedHandler
+                Dim ccPropertyChanged As PropertyChangedEventHandler = Me.PropertyChangedEvent
                 If (ccPropertyChanged IsNot Nothing) Then
                     ccPropertyChanged.Invoke(Me, New PropertyChangedEventArgs(StringLookup.sn(388)))
                 End If
@@ -272,7 +272,7 @@ Partial Public Class CADViewportControl
         ' Pan, rotate and zoom all use the middle button, and only the modifier key chooses which
         ' one: none pans, Ctrl rotates, Shift zooms.
         d.ActiveViewport.Pan.MouseButton = New MouseButton(MouseButtons.Middle, modifierKeys.None)
-        d.ActiveViewport.Rotate.MouseButton = New MouseButton(MouseButtons.Middle, modifierKeys.Ctrl)
+        d.ActiveViewport.Rotate.MouseButton = New MouseButton(MouseButtons.Middle, devDept.Eyeshot.modifierKeys.Ctrl)
         d.ActiveViewport.Zoom.MouseButton = New MouseButton(MouseButtons.Middle, modifierKeys.Shift)
         d.Selection.ColorDynamic = System.Drawing.Color.White
         d.ActiveViewport.OriginSymbol.Visible = False

@@ -8,7 +8,7 @@ Imports Features
 Imports Localization
 Imports Bootstrap
 
-Namespace CAD
+Namespace UU_CAD
 Partial Public Class CADViewportControl
     Inherits UserControl
     Implements INotifyPropertyChanged
@@ -127,16 +127,16 @@ Partial Public Class CADViewportControl
         End Select
     End Sub
 
-    Private Sub RaiseHandleCreated(sender As Object, e As EventArgs)
+    Private Sub RaiseHandleCreated(sender As Object, e As EventArgs) Handles CADViewport.HandleCreated
         MyBase.OnHandleCreated(e)
 
-        Dim currentHandler As HandleCreatedEventHandler = _handleCreatedHandler
+        Dim currentHandler As HandleCreatedEventHandler = HandleCreatedEvent
         If currentHandler IsNot Nothing Then
             currentHandler.Invoke(sender, e)
         End If
     End Sub
 
-    Private Sub OnMouseMoveViewport(sender As Object, e As MouseEventArgs)
+    Private Sub OnMouseMoveViewport(sender As Object, e As MouseEventArgs) Handles CADViewport.MouseMove
         ' A left drag in pick mode only moves the working plane. No cursor point is reported for
         ' it.
         If CADViewport.ActionMode = actionType.SelectVisibleByPick And e.Button = MouseButtons.Left Then
@@ -155,7 +155,7 @@ Partial Public Class CADViewportControl
             _cursorPoint = New UUBase.Common.Math.Geometry.Point3(point3D.ToArray())
             ' The handler is copied to a local first, so a handler removed between the check and
             ' the call cannot cause a null invoke.
-            Dim mouseMoveHandler As MouseMoveEventHandler = _mouseMoveHandler
+            Dim mouseMoveHandler As MouseMoveEventHandler = MouseMoveEvent
             If mouseMoveHandler IsNot Nothing Then
                 mouseMoveHandler.Invoke(sender, e)
             End If
@@ -196,7 +196,7 @@ Partial Public Class CADViewportControl
         PanModeMenuItem.Checked = If(buttonName = StringLookup.sn(276), pushed, False)
     End Sub
 
-    Private Sub RaiseSelectionChanged(sender As Object, e As EventArgs)
+    Private Sub RaiseSelectionChanged(sender As Object, e As EventArgs) Handles CADViewport.SelectionChanged
         ' A selected LinearPath also marks the Mesh held in its EntityData as selected.
         For Each entity As Entity In GetSelectedEntities()
             If TypeOf entity Is LinearPath Then
@@ -207,7 +207,7 @@ Partial Public Class CADViewportControl
             End If
         Next
 
-        Dim selectionChangedHandler As SelectionChangedEventHandler = _selectionChangedHandler
+        Dim selectionChangedHandler As SelectionChangedEventHandler = SelectionChangedEvent
         If selectionChangedHandler IsNot Nothing Then
             ' The event carries Right when _isDisplayBaseUnits is set, and Left otherwise.
             selectionChangedHandler.Invoke(sender, New SelectionChangedEventArgs(If(_isDisplayBaseUnits, MouseButtons.Right, MouseButtons.Left)))
@@ -265,7 +265,7 @@ Partial Public Class CADViewportControl
 
     Public Sub RasterToClipboard()
         Dim image As Drawing.Bitmap = RenderToBitmap()
-        MyServices2.Computer.Clipboard.SetImage(image)
+        My.Computer.Clipboard.SetImage(image)
     End Sub
 
     Public Function RenderToBitmap() As Drawing.Bitmap
@@ -284,7 +284,7 @@ Partial Public Class CADViewportControl
         Return list
     End Function
 
-    Private Sub InitializeViewport(sender As Object, e As EventArgs)
+    Private Sub InitializeViewport(sender As Object, e As EventArgs) Handles CADViewport.Load
         If StringLookup.sl(160) Then
             Exit Sub
         End If

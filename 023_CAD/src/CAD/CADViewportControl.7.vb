@@ -8,7 +8,7 @@ Imports UUBase.Common.Math.Units
 Imports UUBase.Common.Math.Geometry
 Imports CalteNor.Notification
 
-Namespace CAD
+Namespace UU_CAD
 Partial Public Class CADViewportControl
 	Inherits UserControl
 	Implements INotifyPropertyChanged, IBaseOrTargetUnit

@@ -12,7 +12,7 @@ Imports UUBase.Common.Math.Geometry
 Imports UUBase.Common.Math.Units
 
 
-Namespace CAD
+Namespace UU_CAD
 Partial Public Class CADViewportControl
     Inherits System.Windows.Forms.UserControl
     Implements IBaseOrTargetUnit, System.ComponentModel.INotifyPropertyChanged
@@ -20,7 +20,7 @@ Partial Public Class CADViewportControl
 
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
-    Partial Private NotInheritable Class MarchingCubesInput
+    Partial Friend NotInheritable Class MarchingCubesInput
     End Class
 
 #Region "Project Specific"
@@ -66,7 +66,7 @@ Partial Public Class CADViewportControl
 #End Region
 
 #Region "MeasureFunction"
-    Private Sub HandleKeyUp(sender As Object, e As KeyEventArgs)
+    Private Sub HandleKeyUp(sender As Object, e As KeyEventArgs) Handles CADViewport.KeyUp
         If Measuring Then
             If e.KeyCode = Keys.Escape Then
                 Me.Measuring = False
@@ -78,11 +78,11 @@ Partial Public Class CADViewportControl
         MyBase.OnKeyUp(e)
     End Sub
 
-    Private Sub HandleMouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub HandleMouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles CADViewport.MouseDown
         _isDisplayBaseUnits = (e.Button = MouseButtons.Right)
     End Sub
 
-    Private Sub HandleMouseUp(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub HandleMouseUp(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles CADViewport.MouseUp
         ' Only a right-button release ends measuring. Other buttons leave it running.
         If e.Button = MouseButtons.Right Then
             If Measuring Then Measuring = False
@@ -103,7 +103,7 @@ Partial Public Class CADViewportControl
             ' An unchanged value raises no notification, which stops bound controls from looping.
             If CADViewport.BaseUnits = value Then Exit Property
             CADViewport.BaseUnits = value
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(NameOf(ViewportScaleX)))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(NameOf(DisplayBaseUnits)))
         End Set
     End Property
 
@@ -258,7 +258,7 @@ Partial Public Class CADViewportControl
         Me.CADViewport.DoWork(cubesWorkUnit)
 
         ' Get the resulting mesh from the marching cubes
-        Dim result As Mesh = cubesWorkUnit.Result
+        Dim result As devDept.Eyeshot.Entities.Mesh = cubesWorkUnit.Result
 
         If permuteYZ Then
             ' Transform to take y to z, and the z to y. This is more suitable for the default CUBE orientation
@@ -307,7 +307,7 @@ Partial Public Class CADViewportControl
 
 #Region "Export 输出stl"
 
-    Private Sub HandleMouseClick(sender As Object, e As MouseEventArgs)
+    Private Sub HandleMouseClick(sender As Object, e As MouseEventArgs) Handles CADViewport.MouseClick
         ' Forwards the click so MouseClick handlers on this control fire.
         MyBase.OnMouseClick(e)
     End Sub

@@ -11,7 +11,7 @@ Imports devDept.Eyeshot
 Imports devDept.Eyeshot.Entities
 Imports devDept.Eyeshot.Translators
 
-Namespace CAD
+Namespace UU_CAD
 
     Partial Public Class CADViewportControl
         Inherits UserControl
@@ -53,10 +53,25 @@ Namespace CAD
 #Region "properties"
             Public Property MousePressed As MouseButtons
 #End Region
+
+            Public Sub New(mousePressed As MouseButtons)
+                Me.MousePressed = mousePressed
+            End Sub
         End Class
+
+        Public Delegate Sub SelectionChangedEventHandler(sender As Object, e As SelectionChangedEventArgs)
+        Public Delegate Sub MouseMoveEventHandler(sender As Object, e As MouseEventArgs)
+        Public Delegate Sub WorkingPlaneLockStateChangedEventHandler(sender As Object, e As EventArgs)
+        Public Delegate Sub CancelContextMenuItemSelectedEventHandler(sender As Object, e As EventArgs)
+        Public Delegate Sub HandleCreatedEventHandler(sender As Object, e As EventArgs)
+        Public Delegate Sub pointsSelectedDelegate(points As List(Of Point3))
 
         Friend NotInheritable Class PointSelectionState
             Public _pointsCallback As pointsSelectedDelegate
+
+            Friend Sub New(pointsCallback As pointsSelectedDelegate)
+                _pointsCallback = pointsCallback
+            End Sub
 
             ''' <summary>
             ''' A Nothing list is passed on as Nothing, so the callback can tell "no selection" from
@@ -82,6 +97,10 @@ Namespace CAD
 
         Friend NotInheritable Class BoxSelectionState
             Public _pointsCallback As pointsSelectedDelegate
+
+            Friend Sub New(pointsCallback As pointsSelectedDelegate)
+                _pointsCallback = pointsCallback
+            End Sub
 
             Friend Sub ConvertAndRaisePoints(devPoints As List(Of devDept.Geometry.Point3D))
                 If devPoints Is Nothing Then
@@ -375,7 +394,7 @@ Namespace CAD
 
         Private Sub RaiseCancelContextMenuItemSelected()
             ' A local copy keeps the delegate from turning Nothing between the check and the call.
-            Dim handler As CancelContextMenuItemSelectedEventHandler = _cancelContextMenuItemSelectedHandler
+            Dim handler As CancelContextMenuItemSelectedEventHandler = CancelContextMenuItemSelectedEvent
             If handler IsNot Nothing Then
                 handler.Invoke(Me, New EventArgs())
             End If

@@ -7,7 +7,7 @@ Imports UUBase.Common.Math.Units
 Imports Localization
 Imports Point3 = UUBase.Common.Math.Geometry.Point3
 
-Namespace CAD
+Namespace UU_CAD
 <LicenseProvider(GetType(Licensing2.LicenseGuard))>
 Partial Public Class CADViewportControl
     Inherits UserControl
@@ -315,6 +315,19 @@ Partial Public Class CADViewportControl
         End Try
     End Sub
 
+    Public Sub New()
+        LicenseManager.Validate(GetType(CADViewportControl), Me)
+        InitializeComponent()
+        _linearPaths = New List(Of devDept.Eyeshot.Entities.LinearPath)
+        _cadEntities = New List(Of CADEntity)
+        CADMeshes = New ObservableCollectionWithElementPropertyChanged(Of CADMesh)
+        CADPaths = New ObservableCollectionWithElementPropertyChanged(Of CADLinearPath)
+        CADPlanes = New ObservableCollectionWithElementPropertyChanged(Of CADPlane)
+        CADEntities = New ObservableCollectionWithElementPropertyChanged(Of CADEntity)
+        BuildContextMenu()
+        CADViewport.ContextMenuStrip = _contextMenu
+    End Sub
+
     ''' <summary>
     ''' Initializes the component.
     ''' </summary>
@@ -342,7 +355,7 @@ Partial Public Class CADViewportControl
         Dim grid2 As Grid = New Grid(New Point3D(-100.0, -100.0, 0.0), New Point3D(100.0, 100.0, 0.0), 1.0, New Plane(New Point3D(0.0, 0.0, 0.0), New Vector3D(0.0, 0.0, 1.0)), Color.FromArgb(CType(CType(127, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer)),
                                      Color.FromArgb(CType(CType(127, Byte), Integer), CType(CType(32, Byte), Integer), CType(CType(32, Byte), Integer), CType(CType(32, Byte), Integer)), Color.FromArgb(CType(CType(127, Byte), Integer), CType(CType(32, Byte), Integer), CType(CType(32, Byte), Integer), CType(CType(32, Byte), Integer)),
                                      False, False, False, False, 10, 100, 10, Color.FromArgb(CType(CType(127, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(90, Byte), Integer)), Color.Transparent, True)
-        Dim rotateSettings1 As RotateSettings = New RotateSettings(New MouseButton(mouseButtonsZPR.Middle, modifierKeys.Ctrl), 10.0, True, 1.0, rotationType.Turntable, rotationCenterType.CursorLocation, New Point3D(0.0, 0.0, 0.0), False)
+        Dim rotateSettings1 As RotateSettings = New RotateSettings(New MouseButton(mouseButtonsZPR.Middle, devDept.Eyeshot.modifierKeys.Ctrl), 10.0, True, 1.0, rotationType.Turntable, rotationCenterType.CursorLocation, New Point3D(0.0, 0.0, 0.0), False)
         Dim zoomSettings1 As ZoomSettings = New ZoomSettings(New MouseButton(mouseButtonsZPR.Middle, modifierKeys.Shift), 25, True, zoomStyleType.AtCursorLocation, False, 1.0, Color.DeepSkyBlue, devDept.Eyeshot.Camera.perspectiveFitType.Accurate, False, 10, True)
         Dim panSettings1 As PanSettings = New PanSettings(New MouseButton(mouseButtonsZPR.Middle, modifierKeys.None), 25, True)
         Dim navigationSettings1 As NavigationSettings = New NavigationSettings(devDept.Eyeshot.Camera.navigationType.Examine, New MouseButton(mouseButtonsZPR.Left, modifierKeys.None), New Point3D(-1000.0, -1000.0, -1000.0), New Point3D(1000.0, 1000.0, 1000.0), 8.0, 50.0, 50.0)

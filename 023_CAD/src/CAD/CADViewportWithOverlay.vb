@@ -6,7 +6,7 @@ Imports System.ComponentModel
 Imports System.Runtime.InteropServices
 Imports UUBase.Common.Math.Units
 
-Namespace CAD
+Namespace UU_CAD
 Public Class CADViewportWithOverlay
     Inherits devDept.Eyeshot.Design
 
@@ -46,6 +46,11 @@ Public Class CADViewportWithOverlay
 
     Private Const panToDuration As Double = 750
     Private Const cursorSize As Integer = 12
+
+    Public Sub New()
+        AddHandler Application.Idle, AddressOf Viewport_Idle
+        AddHandler Disposed, Sub() RemoveHandler Application.Idle, AddressOf Viewport_Idle
+    End Sub
 
     <DllImport("user32.dll", EntryPoint:="PeekMessage", CharSet:=CharSet.Auto, SetLastError:=True)>
     Friend Shared Function PeekMessage(ByRef msg As NativeMessage, ByVal hWnd As IntPtr, ByVal messageFilterMin As Integer, ByVal messageFilterMax As Integer, ByVal flags As Integer) As Boolean
@@ -308,14 +313,14 @@ Public Class CADViewportWithOverlay
 
     End Sub
 
-    Private Sub OnInvalidate(sender As Object, e As InvalidateEventArgs)
+    Private Sub OnInvalidate(sender As Object, e As InvalidateEventArgs) Handles Me.Invalidated
 
         For Each window As HintWindow In hintWindows
             window.doLayoutIfNescessary()
         Next
     End Sub
 
-    Private Sub OnLayout(sender As Object, e As EventArgs)
+    Private Sub OnLayout(sender As Object, e As EventArgs) Handles Me.Layout
         For Each window As HintWindow In hintWindows
             window.layoutControls()
         Next

@@ -4,7 +4,7 @@ Imports devDept.Geometry
 Imports devDept.Eyeshot.Entities
 Imports UUBase.Common.Math.Geometry
 
-Namespace CAD
+Namespace UU_CAD
 Public Module DevDeptHelpers
 
     ''' <summary>

@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports Licensing2
 Imports Localization
 
-Namespace CAD
+Namespace UU_CAD
 <LicenseProvider(GetType(LicenseGuard))>
 Public Class HintWindow
 	Implements IDisposable

@@ -1,4 +1,4 @@
-Namespace CAD
+Namespace UU_CAD
 Public Module ProductInformation
     ''' <summary>
     ''' Const values are copied into callers at build; rebuild dependents after changing them.

@@ -1,6 +1,6 @@
-Imports CAD.Serialization
+Imports UU_CAD.Serialization
 Imports System.ComponentModel
-Namespace CAD
+Namespace UU_CAD
 Public Interface ICADEntity
     Inherits INotifyPropertyChanged
     Property Visible As Boolean

@@ -3,7 +3,7 @@ Imports System.Drawing
 Imports UUBase.Common.Math.Geometry
 Imports UUBase.Serialization
 
-Namespace CAD.Serialization
+Namespace UU_CAD.Serialization
 Public Class CADMeshDP
     Public Property Color As Color
     Public Property Mesh As MeshDP

@@ -5,12 +5,12 @@ Imports UUBase.Common.Math.Geometry.Point3Extensions
 Imports UUBase.Common.Math.Geometry.Plane3Extensions
 Imports UUBase.Serialization
 Imports UUBase.Common.Math.Geometry.Line3Extensions
-Imports CAD.Serialization
+Imports UU_CAD.Serialization
 Imports System.Runtime.CompilerServices
 Imports devDept.Eyeshot.Entities
 
 
-Namespace CAD.Serialization
+Namespace UU_CAD.Serialization
 Public Class CADPlaneDP
     Public Property Color As Color
     Public Property Plane As Plane3DP

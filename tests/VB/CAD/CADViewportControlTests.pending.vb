@@ -1,0 +1,60 @@
+Imports devDept.Eyeshot.Entities
+Imports devDept.Geometry
+Imports UU_CAD
+Imports UUBase.Common.Math.Geometry
+
+Namespace CAD
+
+    Public Class CADViewportControlTests
+
+        ''' <summary>The 3-D scene inside the control.</summary>
+        Private Shared Function Scene(viewport As CADViewportControl) As CADViewportWithOverlay
+            Return DirectCast(viewport.Controls(0), CADViewportWithOverlay)
+        End Function
+
+        <Fact>
+        Public Sub MeshAndPathAddedToViewportAreFoundAmongItsEntities()
+            Using viewport As New CADViewportControl()
+                Dim box As New CADMesh(UUBase.Common.Math.Geometry.Mesh.CreateBox(New Point3(0, 0, 0), New Point3(2, 1, 1)), Color.Red)
+                Dim path As New CADLinearPath(New List(Of Point3) From {New Point3(0, 0, 0), New Point3(5, 0, 0)}, Color.Blue)
+                viewport.CADMeshes.Add(box)
+                viewport.CADPaths.Add(path)
+
+                Dim entities = Scene(viewport).Entities
+                Assert.Contains(box.BlockReference, entities)
+                Assert.Same(box, box.BlockReference.EntityData)
+                Assert.Contains(path.BlockReference, entities)
+                ' Both stand where they were drawn: the scene spans the box and the path.
+                entities.UpdateBoundingBox()
+                Assert.Equal(New Double() {0, 0, 0}, entities.BoxMin.ToArray().Select(Function(v) Math.Round(v, 9)))
+                Assert.Equal(New Double() {5, 1, 1}, entities.BoxMax.ToArray().Select(Function(v) Math.Round(v, 9)))
+
+                viewport.CADMeshes.Remove(box)
+                Assert.DoesNotContain(box.BlockReference, entities)
+                Assert.Contains(path.BlockReference, entities)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub CameraSetToAViewIsReadBack()
+            Using first As New CADViewportControl(), second As New CADViewportControl()
+                Dim view = Scene(first).ActiveViewport.Camera
+                view.Target = New Point3D(10, 20, 30)
+                view.Distance = 250
+                view.Rotation = New Quaternion(0, 0, 1, 1)
+                view.ZoomFactor = 3
+
+                second.Camera = first.Camera
+                Dim camera = Scene(second).ActiveViewport.Camera
+                Assert.NotSame(view, camera)
+                Assert.Equal(view.Target, camera.Target)
+                Assert.Equal(250.0, camera.Distance)
+                Assert.Equal(view.Rotation, camera.Rotation)
+                Assert.Equal(view.ProjectionMode, camera.ProjectionMode)
+                Assert.Equal(3.0, camera.ZoomFactor)
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace
