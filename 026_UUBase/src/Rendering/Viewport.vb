@@ -1,5 +1,6 @@
 Imports System.ComponentModel
 Imports System.Drawing.Drawing2D
+Imports System.Drawing.Printing
 
 Namespace Rendering
 
@@ -14,17 +15,19 @@ Namespace Rendering
     End Class
 
     ''' <summary>
-    ''' The window of a 2-D view: the screen rectangle it draws in, the model point shown at the
-    ''' middle of that rectangle (in the coordinates of the viewing plane, u to the right and v
-    ''' up) and the scale in pixels per model unit. Screen y grows downwards, so the model's v axis
-    ''' is turned over on its way to the screen.
+    ''' The window of a 2-D view: the screen rectangle of the view, the margins kept free inside it
+    ''' (what is left is the display rectangle the model is fitted and centred in), the model point
+    ''' shown at the middle of the display rectangle (in the coordinates of the viewing plane, u to
+    ''' the right and v up) and the scale in pixels per model unit. Screen y grows downwards, so the
+    ''' model's v axis is turned over on its way to the screen.
     ''' </summary>
     Public Class Viewport
         Implements INotifyPropertyChanged
 
         Private _scale As Single = 1
         Private _center As PointF
-        Private _displayRectangle As RectangleF
+        Private _screenRectangle As RectangleF
+        Private _margin As New Margins(0, 0, 0, 0)
 
         Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
@@ -32,7 +35,7 @@ Namespace Rendering
         End Sub
 
         Public Sub New(screen_bounds As RectangleF)
-            _displayRectangle = screen_bounds
+            _screenRectangle = screen_bounds
         End Sub
 
         Public Sub New(screen_bounds As Rectangle)
@@ -63,29 +66,44 @@ Namespace Rendering
             End Set
         End Property
 
-        ''' <summary>The screen rectangle the view draws in.</summary>
-        Public Property DisplayRectangle As RectangleF
+        ''' <summary>The screen rectangle of the view.</summary>
+        Public Property ScreenRectangle As RectangleF
             Get
-                Return _displayRectangle
+                Return _screenRectangle
             End Get
             Set(value As RectangleF)
-                If value = _displayRectangle Then Return
-                _displayRectangle = value
+                If value = _screenRectangle Then Return
+                _screenRectangle = value
                 OnPropertyChanged(ViewportProperties.DisplayRectangleProperty)
             End Set
         End Property
 
-        ''' <summary>The display rectangle, as the screen sees it.</summary>
-        Public ReadOnly Property ScreenRectangle As RectangleF
+        ''' <summary>The screen rectangle the viewport was made with or was given since.</summary>
+        Public ReadOnly Property ScreenBounds As RectangleF
             Get
-                Return _displayRectangle
+                Return _screenRectangle
             End Get
         End Property
 
-        ''' <summary>The display rectangle the viewport was made with or was given since.</summary>
-        Public ReadOnly Property ScreenBounds As RectangleF
+        ''' <summary>The margins (pixels) kept free inside the screen rectangle.</summary>
+        Public Property Margin As Margins
             Get
-                Return _displayRectangle
+                Return _margin
+            End Get
+            Set(value As Margins)
+                If value Is Nothing Then value = New Margins(0, 0, 0, 0)
+                If value.Equals(_margin) Then Return
+                _margin = value
+                OnPropertyChanged(ViewportProperties.DisplayRectangleProperty)
+            End Set
+        End Property
+
+        ''' <summary>The screen rectangle less the margins: where the model is fitted and centred.</summary>
+        Public ReadOnly Property DisplayRectangle As RectangleF
+            Get
+                Return New RectangleF(_screenRectangle.X + _margin.Left, _screenRectangle.Y + _margin.Top,
+                                      System.Math.Max(0, _screenRectangle.Width - _margin.Left - _margin.Right),
+                                      System.Math.Max(0, _screenRectangle.Height - _margin.Top - _margin.Bottom))
             End Get
         End Property
 
@@ -101,7 +119,8 @@ Namespace Rendering
         End Property
 
         Private Function ScreenMiddle() As PointF
-            Return New PointF(_displayRectangle.X + _displayRectangle.Width / 2.0F, _displayRectangle.Y + _displayRectangle.Height / 2.0F)
+            Dim display = DisplayRectangle
+            Return New PointF(display.X + display.Width / 2.0F, display.Y + display.Height / 2.0F)
         End Function
 
         ''' <summary>The screen point where a model point is drawn.</summary>
@@ -117,17 +136,18 @@ Namespace Rendering
         End Function
 
         Public Function Clone() As Viewport
-            Return New Viewport(_displayRectangle) With {._scale = _scale, ._center = _center}
+            Return New Viewport(_screenRectangle) With {._scale = _scale, ._center = _center,
+                ._margin = New Margins(_margin.Left, _margin.Right, _margin.Top, _margin.Bottom)}
         End Function
 
-        ''' <summary>Two viewports are equal when they draw the same model the same way: same scale, centre and rectangle.</summary>
+        ''' <summary>Two viewports are equal when they draw the same model the same way: same scale, centre, rectangle and margins.</summary>
         Public Overrides Function Equals(obj As Object) As Boolean
             Dim other = TryCast(obj, Viewport)
-            Return other IsNot Nothing AndAlso other._scale = _scale AndAlso other._center = _center AndAlso other._displayRectangle = _displayRectangle
+            Return other IsNot Nothing AndAlso other._scale = _scale AndAlso other._center = _center AndAlso other._screenRectangle = _screenRectangle AndAlso other._margin.Equals(_margin)
         End Function
 
         Public Overrides Function GetHashCode() As Integer
-            Return _scale.GetHashCode() Xor _center.GetHashCode() Xor _displayRectangle.GetHashCode()
+            Return _scale.GetHashCode() Xor _center.GetHashCode() Xor _screenRectangle.GetHashCode()
         End Function
 
         Protected Sub OnPropertyChanged(property_name As String)

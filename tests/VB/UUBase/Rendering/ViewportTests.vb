@@ -41,6 +41,12 @@ Namespace UUBase.RenderingTests
             copy.Scale = 20
             Assert.Equal(ViewportProperties.ScaleProperty, changed)
             Assert.False(copy.Equals(viewport))
+
+            ' Margins shrink the display rectangle the centre is drawn in the middle of.
+            copy.Margin = New Printing.Margins(0, 0, 0, 100)
+            Assert.Equal(ViewportProperties.DisplayRectangleProperty, changed)
+            Assert.Equal(New RectangleF(0, 0, 800, 500), copy.DisplayRectangle)
+            Assert.Equal(250.0F, WorldCoordinates.Project_To_Screen(plane.getPointAt(5, 2), plane, copy).Y, 3)
         End Sub
 
     End Class
