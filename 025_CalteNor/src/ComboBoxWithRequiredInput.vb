@@ -8,6 +8,9 @@ Public Class ComboBoxWithRequiredInput
 
     Private _showRequriedInput As Boolean = True
 
+    ''' <summary>Turned on by the detonator box when it initializes; the box draws no label, so nothing reads it.</summary>
+    Public Property ShrinkLabelWidth As Boolean
+
     Public Property ShowRequriedInput As Boolean
         Get
             Return _showRequriedInput

@@ -200,11 +200,11 @@ Public Class DetonatorComboBox
 
         _displayBaseUnits = displayBaseUnits
         'create column list
-        Dim columns As New List(Of String) From {StringPI.Detonator_Name, StringPI.Detonator_Type, StringPI.Detonator_Manufacturer, StringPI.Detonator_ID}
+        Dim columns As New List(Of String) From {DetonatorListItemObject.PI_NAME, DetonatorListItemObject.PI_TYPE, DetonatorListItemObject.PI_MANUFACTURER, DetonatorListItemObject.PI_ID}
         DropDownColumns = columns.ConvertToCsvList()
 
         ' Headers are separated by new lines and assigned to the columns by position.
-        DropDownColumnsHeaders = String.Join(Environment.NewLine, {My.Resources.Strings.str_ID1, My.Resources.Strings.str_Name, My.Resources.Strings.str_Type, My.Resources.Strings.str_Manufacturer})
+        DropDownColumnsHeaders = String.Join(Environment.NewLine, {My.Resources.Strings.str_Name, My.Resources.Strings.str_Type, My.Resources.Strings.str_Manufacturer, My.Resources.Strings.str_ID1})
         EnablePopupResize = True
         DropDownWidth = 480
         DropDownHeight = 250

@@ -36,7 +36,7 @@ Partial Public Class UnitSelectorColumnGrid
         ' selector is shown.
         e.FilterPopup.GripSize = New Size(14, 30)
 
-        If e.GridColumn.EditorType = GetType(GridDoubleUnitEditControl) Then
+        If e.GridColumn.EditorType = GetType(CalteNor.StromaSuperGrid.CellEditor.GridDoubleInput) Then
             selectedColumn = CType(e.GridColumn, ColumnDouble)
 
             If selectedColumn.UnitConverter IsNot Nothing Then
@@ -62,7 +62,7 @@ Partial Public Class UnitSelectorColumnGrid
                         unitSelectorControl = New DensityUnitSelectorControl
                     Case GetType(LinearMassDensityConverter)
                         unitSelectorControl = New LinearMassDensityUnitSelectorControl
-                    Case GetType(HyperbolicPowerFactorByVolumeConverter)
+                    Case GetType(HyperbolicPowderFactorByVolumeConverter)
                         unitSelectorControl = New HyperbolicPowerFactorByVolumeUnitSelectorControl
                     Case GetType(PercentConverter)
                         unitSelectorControl = New PercentUnitSelectorControl

@@ -10,6 +10,18 @@ Partial Public Class FaddingDialogBase
     Dim _OpacityRate As Double
     Dim _FadeOut As Boolean
     '-----------------------------------------
+    ''' <summary>
+    ''' The dialog fades in when shown and, with FadeOut, out when closed: 0.1 opacity a 100 ms
+    ''' tick.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+        MyTimer = New Timer With {.Interval = 100}
+        _OpacityRate = 0.1
+        AddHandler Shown, AddressOf MyShow
+        AddHandler FormClosing, AddressOf MyClose
+    End Sub
+    '-----------------------------------------
     Private Sub MyClose(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
         If FadeOut Then
             If Not flagNoFadeIn Then

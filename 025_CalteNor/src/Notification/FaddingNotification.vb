@@ -6,6 +6,24 @@ Partial Public Class FaddingNotification
     Private _UseShutdownTimer As Boolean
     Private _ShutdownTimerDelay As Integer
 
+    Public Sub New(ByVal title As String, ByVal message As String, ByVal textFont As Font)
+        Me.New(title, message, textFont, Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' Shows the message (and image) under the title; it opens at the owner's bottom right and,
+    ''' with UseShutdownTimer, closes itself after ShutdownTimerDelay.
+    ''' </summary>
+    Public Sub New(ByVal title As String, ByVal message As String, ByVal textFont As Font, ByVal img As Image)
+        InitializeComponent()
+        Text = title
+        MessageLabel.Text = message
+        MessageLabel.Font = textFont
+        IconPictureBox.Image = img
+        AddHandler Load, AddressOf SetupSizeAndPosition
+        AddHandler Shown, AddressOf StartShutdownTimer
+    End Sub
+
     Public WriteOnly Property MessageAlignment() As ContentAlignment
         Set(ByVal Value As ContentAlignment)
             MessageLabel.TextAlign = Value

@@ -17,6 +17,14 @@ Public Class NotificationControl2
 	Private m_RelativePosition As PositionType
 	Private m_HorizontalTextAlignment As StringAlignment
 
+	''' <summary>
+	''' The message is shown over the owner control, where DisplayNotification places it.
+	''' </summary>
+	Public Sub New(ByVal message As String, ByVal owner As Control)
+		m_Message = message
+		Parent = owner
+	End Sub
+
 
 	''' <summary>
 	''' Enum for determining what horizontal plane the message is placed at

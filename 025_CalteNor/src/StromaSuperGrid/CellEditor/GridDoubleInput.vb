@@ -55,6 +55,22 @@ Namespace StromaSuperGrid.CellEditor
         Private always_display_zero As Boolean
 
         ''' <summary>
+        ''' The grid makes the editor from its column's parameters: the unit, rounding, ignored text
+        ''' and the limits typed values are held to.
+        ''' </summary>
+        Public Sub New(ByVal args As GridDoubleInputArguments)
+            InitializeComponent()
+            Me.unit = args.UnitConverter
+            Me.ignoreBaseConvert = args.DisplayBaseUntis
+            Me.rounder = args.RoundingProvider
+            Me._ignoredText = args.IgnoreText
+            Me.disable_rounding_for_str_represnt = args.DisplayTrailingZeros
+            Me.always_display_zero = args.ForceShow0Value
+            Me.boundDoubleComparer = New CalteNor.Common.BindingComponents.DoubleMinMaxComparer() With {.MinimumValue = args.MinimumValue, .MaximumValue = args.MaximumValue}
+            AddHandler LostFocus, AddressOf ctlDoubleInput_LostFocus
+        End Sub
+
+        ''' <summary>
         ''' Handles the LostFocus event of the ctlDoubleInput control.
         ''' </summary>
         ''' <param name="sender">The source of the event.</param>

@@ -174,8 +174,8 @@ Namespace StromaSuperGrid.Columns
                 Return Me._minAllowedValue
             End Get
             Set(value As Double)
-                ' Both limits start at 0. Each setter stores its own value independently of the
-                ' other limit.
+                ' The limits start open (no minimum, no maximum). Each setter stores its own value
+                ' independently of the other limit.
                 If Me._minAllowedValue <> value Then
                     Me._minAllowedValue = value
                     Me.UpdateEditorParams()
@@ -183,7 +183,7 @@ Namespace StromaSuperGrid.Columns
             End Set
         End Property
         ''' <summary>Store the allowed minimum value for this Columnn's cells.</summary>
-        Private _minAllowedValue As Double
+        Private _minAllowedValue As Double = Double.NegativeInfinity
 
         Public Property MaxAllowedValue As Double
             Get
@@ -197,7 +197,7 @@ Namespace StromaSuperGrid.Columns
             End Set
         End Property
         ''' <summary>Store the allowed maximum value for this Columnn's cells.</summary>
-        Private _maxAllowedValue As Double
+        Private _maxAllowedValue As Double = Double.PositiveInfinity
 
         ''' <summary>Get or set if to display ZeroValue.</summary>
         Public Property ShowZeroValue As Boolean
@@ -212,6 +212,21 @@ Namespace StromaSuperGrid.Columns
             End Set
         End Property
         Private _showZeroValue As Boolean = False
+
+        Public Sub New()
+            Me.New(String.Empty)
+        End Sub
+
+        ''' <summary>
+        ''' A column edited in the grid's double input, which takes and shows the values in the
+        ''' column's unit.
+        ''' </summary>
+        Public Sub New(ByVal headerText As String)
+            MyBase.New(headerText)
+            MyBase.EditorType = GetType(CalteNor.StromaSuperGrid.CellEditor.GridDoubleInput)
+            Me._headerTextWithoutUnits = headerText
+            Me.UpdateEditorParams()
+        End Sub
 
 #End Region
 
