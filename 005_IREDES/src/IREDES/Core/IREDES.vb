@@ -101,7 +101,7 @@ Public NotInheritable Class IREDES
                               ),
                  New XElement(XName.Get(Type, Main_XMLns), DataCaptureType),
                  New XElement(XName.Get(Description, Main_XMLns), StandardDescription),
-                 New XElement(XName.Get(ExportTimestamp, Main_XMLns), StandardDescription),
+                 New XElement(XName.Get(ExportTimestamp, Main_XMLns), now),
                  If(Not String.IsNullOrEmpty(comment), New XElement(XName.Get(DocComment, Main_XMLns), comment), Nothing),
                  New XElement(XName.Get(DrillString, Main_XMLns), "0"),
                  New XElement(XName.Get(Plan_name, Main_XMLns), Name),
