@@ -444,6 +444,9 @@ Public Class DockMainManager
     Partial Private Class DockContainerItemEx
         Inherits DockContainerItem
         Private _Dock As eDockSide
+        Public Sub New(ByVal name As String, ByVal text As String)
+            MyBase.New(name, text)
+        End Sub
         Public Sub UpdateDock(ByVal bar As Bar)
             ' A floating or siteless bar is recorded as None, which makes
             ' OpenDockContainerOnActive reopen the panel in the document area.

@@ -7,6 +7,14 @@ Partial Public Class MoreColorsItem
     Inherits ButtonItem
 
     ''' <summary>
+    ''' The "More Colors" entry of the colour menus: a click opens the colour dialog.
+    ''' </summary>
+    Public Sub New()
+        Text = My.Resources.Strings.str_More_Colors
+        AddHandler Click, AddressOf MoreColorItemClicked
+    End Sub
+
+    ''' <summary>
     ''' Chains to the parameterless constructor. A null handler is skipped, so the item can be
     ''' built without a listener.
     ''' </summary>
@@ -48,5 +56,9 @@ Partial Public Class MoreColorsItem
         Inherits EventArgs
 
         Public Property SelectedColor() As Color
+
+        Public Sub New(ByVal selectedColor As Color)
+            Me.SelectedColor = selectedColor
+        End Sub
     End Class
 End Class

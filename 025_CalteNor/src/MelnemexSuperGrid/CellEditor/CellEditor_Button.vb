@@ -10,6 +10,17 @@ Namespace StromaSuperGrid.CellEditor
     Private _ImagePressed As System.Drawing.Image
     Private _ValueWhenPressed As String
 
+    ''' <summary>
+    ''' The grid makes the editor from its column's parameters; a click writes ValueWhenPressed
+    ''' into the cell.
+    ''' </summary>
+    Public Sub New(ByVal args As ButtonInputArguments)
+        _ImageDisabled = args.Image
+        _ImagePressed = args.ImageHover
+        _ValueWhenPressed = args.ValueWhenPressed
+        AddHandler Click, AddressOf button_click
+    End Sub
+
     Shared Sub New()
         LicenseManager.Validate(GetType(CellEditor_Button))
     End Sub

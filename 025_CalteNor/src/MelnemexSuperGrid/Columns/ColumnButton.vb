@@ -14,6 +14,20 @@ Namespace StromaSuperGrid.Columns
         Private _ImagePressed As Image
 
         ''' <summary>
+        ''' A column of image buttons: a cell shows image until pressed, then imagePressed, and
+        ''' holds valueWhenNotPressed or valueWhenPressed.
+        ''' </summary>
+        Public Sub New(ByVal name As String, ByVal image As Image, ByVal imagePressed As Image, ByVal valueWhenNotPressed As String, ByVal valueWhenPressed As String)
+            MyBase.New(name)
+            _Image = image
+            _ImagePressed = imagePressed
+            Me.ValueWhenNotPressed = valueWhenNotPressed
+            Me.ValueWhenPressed = valueWhenPressed
+            EditorType = GetType(CalteNor.StromaSuperGrid.CellEditor.CellEditor_Button)
+            EditorParams = New Object() {New CalteNor.StromaSuperGrid.CellEditor.ButtonInputArguments() With {.Image = image, .ImageHover = imagePressed, .ValueWhenPressed = valueWhenPressed}}
+        End Sub
+
+        ''' <summary>
         ''' Raises OnButtonPressed with the cell. Handlers run before this method returns.
         ''' </summary>
         Public Sub ButtonPressed(cell As GridCell)
@@ -23,6 +37,10 @@ Namespace StromaSuperGrid.Columns
         Partial Public Class ColumnButtonPressedEventArgs
             Inherits EventArgs
             Public Property ButtonCell As GridCell
+
+            Public Sub New(ByVal cell As GridCell)
+                ButtonCell = cell
+            End Sub
         End Class
     End Class
 End Namespace
