@@ -14,6 +14,13 @@ Public Class BlockModelWriter
 
 	Private mBlockModel As BlockModel
 
+	Public Sub New(fileName As String, model As BlockModel)
+		MyBase.New(fileName)
+		mBlockModel = model
+		mFields = GetFields(model)
+		mNumRecords = GetRecordCount(model)
+	End Sub
+
 
 #Region "Overrides"
 

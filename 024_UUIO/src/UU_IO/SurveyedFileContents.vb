@@ -21,6 +21,15 @@ Namespace UU_IO
         Public MustOverride Sub Load(filename As String)
 
         ''' <summary>
+        ''' Why a file could not be read at all.
+        ''' </summary>
+        Public Enum RingReadError
+            FilenameNotSet
+            FileDoesNotExist
+            FileEmpty
+        End Enum
+
+        ''' <summary>
         ''' Do Some basic checking of the file
         ''' </summary>
         ''' <param name="filename"></param>
@@ -91,6 +100,10 @@ Namespace UU_IO
 
             Shared Sub New()
                 LicenseManager.Validate(GetType(RingReaderException))
+            End Sub
+
+            Public Sub New(reason As RingReadError)
+                MyBase.New(reason.ToString())
             End Sub
 
             Public Sub New(message As String)

@@ -115,7 +115,7 @@ Public Class SurveyedHolesIREDESReader
 
         elementName = rtr.Name
         If Not elementName.Equals("RingSet") Then
-            Throw New RingReaderException(String.Format(Resources.String_FileFormat_UnknownE1_E2, MyElementName(elementName), MyPosition(rtr)))
+            Throw New RingReaderException(String.Format(My.Resources.String_FileFormat_UnknownE1_E2, MyElementName(elementName), MyPosition(rtr)))
         End If
 
         alNeccessaryNodes = New Dictionary(Of String, Boolean)
@@ -132,7 +132,7 @@ Public Class SurveyedHolesIREDESReader
                         Call ReadNodeChildOfRingSet(rtr, inputFile)
                     Case "", ""
                         If Not alNeccessaryNodes("") Then
-                            Throw New RingReaderException(String.Format(Resources.String_FileFormat_UnknownE1_E2, MyUnexpectedElement(rtr.Name), MyPosition(rtr)))
+                            Throw New RingReaderException(String.Format(My.Resources.String_FileFormat_UnknownE1_E2, MyUnexpectedElement(rtr.Name), MyPosition(rtr)))
                         End If
                         Call ReadNodeTransformationMatrix(rtr, inputFile)
                         alNeccessaryNodes("") = False
@@ -143,7 +143,7 @@ Public Class SurveyedHolesIREDESReader
                             Call ReadNodeHoles(rtr, inputFile)
                             alNeccessaryNodes("Cutfaces") = False
                         Else
-                            Throw New RingReaderException(String.Format(Resources.String_FileFormat_UnknownE1_E2, MyUnexpectedElement(rtr.Name), MyPosition(rtr)))
+                            Throw New RingReaderException(String.Format(My.Resources.String_FileFormat_UnknownE1_E2, MyUnexpectedElement(rtr.Name), MyPosition(rtr)))
                         End If
                     Case "Description", ""
                         ' The description becomes the ring name, adjusted so it does not clash
@@ -164,7 +164,7 @@ Public Class SurveyedHolesIREDESReader
         ' Checking if all neccessary nodes are were not found
         For Each entry As KeyValuePair(Of String, Boolean) In alNeccessaryNodes
             ' The position reported is where the RingSet ends, not where the element was expected.
-            If entry.Value Then Throw New RingReaderException(String.Format(Resources.String_FileFormat_UnknownE1_E2, MyMissingElement(entry.Key), MyPosition(rtr)))
+            If entry.Value Then Throw New RingReaderException(String.Format(My.Resources.String_FileFormat_UnknownE1_E2, MyMissingElement(entry.Key), MyPosition(rtr)))
         Next
     End Sub
 
@@ -173,7 +173,7 @@ Public Class SurveyedHolesIREDESReader
         Dim elementName As String = rtr.Name
 
         If Not elementName.Equals("") AndAlso Not rtr.Name.Equals("") Then
-            Throw New RingReaderException(String.Format(Resources.String_FileFormat_UnknownE1_E2, MyElementName(elementName), MyPosition(rtr)))
+            Throw New RingReaderException(String.Format(My.Resources.String_FileFormat_UnknownE1_E2, MyElementName(elementName), MyPosition(rtr)))
         End If
 
         ' If there is no ID descendant, the reader stops at the end of the current element, so the
@@ -196,7 +196,7 @@ Public Class SurveyedHolesIREDESReader
 
         elementname = rtr.Name()
         If Not elementname.Equals("CreationDate") AndAlso Not rtr.Name.Equals("ModifDate") Then
-            Throw New RingReaderException(String.Format(Resources.String_FileFormat_UnknownE1_E2, MyElementName(elementname), MyPosition(rtr)))
+            Throw New RingReaderException(String.Format(My.Resources.String_FileFormat_UnknownE1_E2, MyElementName(elementname), MyPosition(rtr)))
         End If
 
         Do While rtr.NodeType <> XmlNodeType.EndElement OrElse Not rtr.Name.Equals(elementname)
@@ -216,7 +216,7 @@ Public Class SurveyedHolesIREDESReader
                         Catch ex As FormatException
                             ' A date that cannot be converted is reported with the element name
                             ' and its position.
-                            Throw New RingReaderException(String.Format(Resources.String_FileFormat_UnknownE1_E2, MyInvalidValue(value), MyPosition(rtr), ex.Message))
+                            Throw New RingReaderException(String.Format(My.Resources.String_FileFormat_UnknownE1_E2, MyInvalidValue(value), MyPosition(rtr), ex.Message))
                         End Try
 
                     Case "Creator", ""
@@ -241,7 +241,7 @@ Public Class SurveyedHolesIREDESReader
 
         elementname = rtr.Name()
         If Not elementname.Equals("Creator") AndAlso Not rtr.Name.Equals("") Then
-            Throw New RingReaderException(String.Format(Resources.String_FileFormat_UnknownE1_E2, MyElementName(elementname), MyPosition(rtr)))
+            Throw New RingReaderException(String.Format(My.Resources.String_FileFormat_UnknownE1_E2, MyElementName(elementname), MyPosition(rtr)))
         End If
 
         Do While rtr.NodeType <> XmlNodeType.EndElement OrElse Not rtr.Name.Equals(elementname)
@@ -273,7 +273,7 @@ Public Class SurveyedHolesIREDESReader
 
         elementname = rtr.Name()
         If Not elementname.Equals("") AndAlso Not rtr.Name.Equals("") Then
-            Throw New RingReaderException(String.Format(Resources.String_FileFormat_UnknownE1_E2, MyElementName(elementname), MyPosition(rtr)))
+            Throw New RingReaderException(String.Format(My.Resources.String_FileFormat_UnknownE1_E2, MyElementName(elementname), MyPosition(rtr)))
         End If
 
         matrixRows = New List(Of Double())
@@ -321,7 +321,7 @@ Public Class SurveyedHolesIREDESReader
 
         elementname = rtr.Name()
         If Not elementname.Equals("") AndAlso Not rtr.Name.Equals("") Then
-            Throw New RingReaderException(String.Format(Resources.String_FileFormat_UnknownE1_E2, MyElementName(elementname), MyPosition(rtr)))
+            Throw New RingReaderException(String.Format(My.Resources.String_FileFormat_UnknownE1_E2, MyElementName(elementname), MyPosition(rtr)))
         End If
 
         Do While rtr.NodeType <> XmlNodeType.EndElement OrElse Not rtr.Name.Equals(elementname)
@@ -329,19 +329,19 @@ Public Class SurveyedHolesIREDESReader
                 Select Case rtr.Name
                     Case "", ""
                         If cX IsNot Nothing Then
-                            Throw New RingReaderException(String.Format(Resources.String_Error_XAlreadyDefinedInNodeCoord_E1_SurveyedHolesIREDESFileReader_ReadNodeCoord, MyPosition(rtr)))
+                            Throw New RingReaderException(String.Format(My.Resources.String_Error_XAlreadyDefinedInNodeCoord_E1_SurveyedHolesIREDESFileReader_ReadNodeCoord, MyPosition(rtr)))
                         Else
                             cX = rtr.ReadElementContentAsDouble()
                         End If
                     Case "", ""
                         If cY IsNot Nothing Then
-                            Throw New RingReaderException(String.Format(Resources.String_Error_YAlreadyDefinedInNodeCoord_E1_SurveyedHolesIREDESFileReader_ReadNodeCoord, MyPosition(rtr)))
+                            Throw New RingReaderException(String.Format(My.Resources.String_Error_YAlreadyDefinedInNodeCoord_E1_SurveyedHolesIREDESFileReader_ReadNodeCoord, MyPosition(rtr)))
                         Else
                             cY = rtr.ReadElementContentAsDouble()
                         End If
                     Case "", ""
                         If cZ IsNot Nothing Then
-                            Throw New RingReaderException(String.Format(Resources.String_Error_ZAlreadyDefinedInNodeCoord_E1_SurveyedHolesIREDESFileReader_ReadNodeCoord, MyPosition(rtr)))
+                            Throw New RingReaderException(String.Format(My.Resources.String_Error_ZAlreadyDefinedInNodeCoord_E1_SurveyedHolesIREDESFileReader_ReadNodeCoord, MyPosition(rtr)))
                         Else
                             cZ = rtr.ReadElementContentAsDouble()
                         End If
@@ -361,7 +361,7 @@ Public Class SurveyedHolesIREDESReader
 
         ' Check if the coordinates are not complete
         If cX Is Nothing OrElse cY Is Nothing OrElse cZ Is Nothing OrElse cW Is Nothing Then
-            Throw New RingReaderException(String.Format(Resources.String_Error_IncompleteNodeCoord_E1_SurveyedHolesIREDESFileReader_ReadNodeCoord, MyPosition(rtr)))
+            Throw New RingReaderException(String.Format(My.Resources.String_Error_IncompleteNodeCoord_E1_SurveyedHolesIREDESFileReader_ReadNodeCoord, MyPosition(rtr)))
         End If
 
         Return New Double() {cX.Value, cY.Value, cZ.Value, cW.Value}
@@ -373,7 +373,7 @@ Public Class SurveyedHolesIREDESReader
 
         elementname = rtr.Name
         If Not elementname.Equals("Cutfaces") AndAlso Not rtr.Name.Equals("Holes") Then
-            Throw New RingReaderException(String.Format(Resources.String_FileFormat_UnknownE1_E2, MyElementName(elementname), MyPosition(rtr)))
+            Throw New RingReaderException(String.Format(My.Resources.String_FileFormat_UnknownE1_E2, MyElementName(elementname), MyPosition(rtr)))
         End If
 
         Do While rtr.NodeType <> XmlNodeType.EndElement OrElse Not rtr.Name.Equals(elementname)
@@ -409,7 +409,7 @@ Public Class SurveyedHolesIREDESReader
 
         elementname = rtr.Name()
         If Not elementname.Equals("Hole") AndAlso Not rtr.Name.Equals("") Then
-            Throw New RingReaderException(String.Format(Resources.String_FileFormat_UnknownE1_E2, MyElementName(elementname), MyPosition(rtr)))
+            Throw New RingReaderException(String.Format(My.Resources.String_FileFormat_UnknownE1_E2, MyElementName(elementname), MyPosition(rtr)))
         End If
 
         holeName = String.Empty
@@ -471,7 +471,7 @@ Public Class SurveyedHolesIREDESReader
 
         elementname = rtr.Name()
         If Not rtr.Name.Equals("StartingPoint") AndAlso Not rtr.Name.Equals("") AndAlso Not rtr.Name.Equals("EndingPoint") AndAlso Not rtr.Name.Equals("") Then
-            Throw New RingReaderException(String.Format(Resources.String_FileFormat_UnknownE1_E2, MyElementName(""), MyPosition(rtr)))
+            Throw New RingReaderException(String.Format(My.Resources.String_FileFormat_UnknownE1_E2, MyElementName(""), MyPosition(rtr)))
         End If
 
         cX = Nothing

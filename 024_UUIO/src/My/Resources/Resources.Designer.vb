@@ -266,5 +266,50 @@ Namespace My.Resources
                 Return ResourceManager.GetString("UUException1204", resourceCulture)
             End Get
         End Property
+        
+        '<summary>
+        '  Looks up a localized string similar to The file format is not as expected: {0} at {1}..
+        '</summary>
+        Friend ReadOnly Property String_FileFormat_UnknownE1_E2() As String
+            Get
+                Return ResourceManager.GetString("String_FileFormat_UnknownE1_E2", resourceCulture)
+            End Get
+        End Property
+        
+        '<summary>
+        '  Looks up a localized string similar to X is already defined in the node coordinate at {0}..
+        '</summary>
+        Friend ReadOnly Property String_Error_XAlreadyDefinedInNodeCoord_E1_SurveyedHolesIREDESFileReader_ReadNodeCoord() As String
+            Get
+                Return ResourceManager.GetString("String_Error_XAlreadyDefinedInNodeCoord_E1_SurveyedHolesIREDESFileReader_ReadNodeCoord", resourceCulture)
+            End Get
+        End Property
+        
+        '<summary>
+        '  Looks up a localized string similar to Y is already defined in the node coordinate at {0}..
+        '</summary>
+        Friend ReadOnly Property String_Error_YAlreadyDefinedInNodeCoord_E1_SurveyedHolesIREDESFileReader_ReadNodeCoord() As String
+            Get
+                Return ResourceManager.GetString("String_Error_YAlreadyDefinedInNodeCoord_E1_SurveyedHolesIREDESFileReader_ReadNodeCoord", resourceCulture)
+            End Get
+        End Property
+        
+        '<summary>
+        '  Looks up a localized string similar to Z is already defined in the node coordinate at {0}..
+        '</summary>
+        Friend ReadOnly Property String_Error_ZAlreadyDefinedInNodeCoord_E1_SurveyedHolesIREDESFileReader_ReadNodeCoord() As String
+            Get
+                Return ResourceManager.GetString("String_Error_ZAlreadyDefinedInNodeCoord_E1_SurveyedHolesIREDESFileReader_ReadNodeCoord", resourceCulture)
+            End Get
+        End Property
+        
+        '<summary>
+        '  Looks up a localized string similar to The node coordinate at {0} is incomplete..
+        '</summary>
+        Friend ReadOnly Property String_Error_IncompleteNodeCoord_E1_SurveyedHolesIREDESFileReader_ReadNodeCoord() As String
+            Get
+                Return ResourceManager.GetString("String_Error_IncompleteNodeCoord_E1_SurveyedHolesIREDESFileReader_ReadNodeCoord", resourceCulture)
+            End Get
+        End Property
     End Module
 End Namespace

@@ -37,6 +37,11 @@ Public Class DatamineHole
         Inherits UUBase.Common.Math.Geometry.Point3
         Public Property index As Integer
 
+        Public Sub New(ByVal x As Double, ByVal y As Double, ByVal z As Double, ByVal index As Integer)
+            MyBase.New(x, y, z)
+            Me.index = index
+        End Sub
+
         Shared Sub New()
             LicenseManager.Validate(GetType(HolePoint))
         End Sub

@@ -24,18 +24,29 @@ Namespace UU_IO.Surpac
         ''' </summary>
         Public Property Rounder As UUBase.Common.Math.Rounding
 
+        ''' <summary>
+        ''' A document of no strings yet, at scale 1, its points rounded to the nearest
+        ''' thousandth; its first line is the name given.
+        ''' </summary>
+        Public Sub New(file_name As String)
+            Me.ScaleFactor = 1
+            Me.Rounder = UUBase.Common.Math.Rounding.GetRoundingToNearestThousandth()
+            _fileHeader = file_name
+            _records = New List(Of SurpacStringRecord) From {CreateHeader()}
+        End Sub
+
         Private Function CreateHeader() As SurpacStringRecord
             Dim headerD = New List(Of String)
-            headerD.Add(Chr(60).ToString)
-            headerD.Add(Chr(60).ToString)
-            headerD.Add(Chr(60).ToString)
+            headerD.Add(ChrW(60).ToString)
+            headerD.Add(ChrW(60).ToString)
+            headerD.Add(ChrW(60).ToString)
             Return New SurpacStringRecord(0, 0, 0, 0, headerD)
         End Function
 
         Private Function CreateFileInfoDValue(file_name As String) As String
             ' The timestamp is taken in UTC and formatted with the invariant culture, so the text
             ' does not depend on the machine's time zone or locale.
-            Return String.Format(Chr(969), file_name, DateTime.UtcNow.ToString(Chr(930), CultureInfo.InvariantCulture))
+            Return String.Format(ChrW(969), file_name, DateTime.UtcNow.ToString(ChrW(930), CultureInfo.InvariantCulture))
         End Function
 
         Public Function CreateStringRecordFromPoint(point As Point3,
@@ -233,6 +244,12 @@ Namespace UU_IO.Surpac
             Private _pointDictionary As Dictionary(Of String, String)
             Private _total_distance As Double
 
+            Public Sub New(distance_scale_factor As Double)
+                _pointDictionary = New Dictionary(Of String, String)
+                Me.DistanceScaleFactor = distance_scale_factor
+                Me.ValueRounder = UUBase.Common.Math.Rounding.GetRoundingToNearestThousandth()
+            End Sub
+
             Public Property ValueRounder() As UUBase.Common.Math.Rounding
 
             Public Property DistanceScaleFactor() As Double
@@ -265,23 +282,23 @@ Namespace UU_IO.Surpac
 
                 ' Entries stay in the dictionary between calls on the same builder, so every call
                 ' overwrites the keys it owns.
-                _pointDictionary(Chr(733)) = stope
-                _pointDictionary(Chr(728)) = ring
-                _pointDictionary(Chr(738)) = holeDelays
+                _pointDictionary(ChrW(733)) = stope
+                _pointDictionary(ChrW(728)) = ring
+                _pointDictionary(ChrW(738)) = holeDelays
 
                 ' Only the trailing digits of ring are used; when ring does not end in a digit,
                 ' the whole ring is used instead.
                 Dim holeNumberIntegerValue As String = GetHoleNumberIntegerComponent(ring)
                 If Not String.IsNullOrEmpty(holeNumberIntegerValue) Then
-                    _pointDictionary(Chr(729)) = holeNumberIntegerValue
+                    _pointDictionary(ChrW(729)) = holeNumberIntegerValue
                 Else
-                    _pointDictionary(Chr(729)) = ring
+                    _pointDictionary(ChrW(729)) = ring
                 End If
 
-                _pointDictionary(Chr(730)) = hole_number
-                _pointDictionary(Chr(731)) = hole_diameter
-                _pointDictionary(Chr(732)) = index.ToString()
-                _pointDictionary(Chr(740)) = point_number.ToString()
+                _pointDictionary(ChrW(730)) = hole_number
+                _pointDictionary(ChrW(731)) = hole_diameter
+                _pointDictionary(ChrW(732)) = index.ToString()
+                _pointDictionary(ChrW(740)) = point_number.ToString()
 
                 If to_point IsNot Nothing Then
                     ' The first point of a line has no previous point, so distance, bearing and
@@ -294,10 +311,10 @@ Namespace UU_IO.Surpac
                         d = displ.magnitude() * DistanceScaleFactor
                         _total_distance += d
 
-                        _pointDictionary(Chr(736)) = ValueRounder().RoundToString(d)
-                        _pointDictionary(Chr(734)) = ValueRounder().RoundToString(displ.azimuth())
-                        _pointDictionary(Chr(735)) = ValueRounder().RoundToString(displ.dump())
-                        _pointDictionary(Chr(737)) = ValueRounder().RoundToString(_total_distance)
+                        _pointDictionary(ChrW(736)) = ValueRounder().RoundToString(d)
+                        _pointDictionary(ChrW(734)) = ValueRounder().RoundToString(displ.azimuth())
+                        _pointDictionary(ChrW(735)) = ValueRounder().RoundToString(displ.dump())
+                        _pointDictionary(ChrW(737)) = ValueRounder().RoundToString(_total_distance)
                     End If
 
                     If reference_point IsNot Nothing Then
@@ -305,7 +322,7 @@ Namespace UU_IO.Surpac
                             ' Both references are needed; only the x coordinate after the plane's
                             ' XZ transform is recorded.
                             Dim rotated_point = Point3Extensions.transform(to_point, reference_plane.getXZTransform())
-                            _pointDictionary(Chr(727)) = ValueRounder().RoundToString(rotated_point.x)
+                            _pointDictionary(ChrW(727)) = ValueRounder().RoundToString(rotated_point.x)
                         End If
                     End If
                 End If
@@ -315,11 +332,11 @@ Namespace UU_IO.Surpac
                     ' index 1 is tested first, so a one-point line is marked as a start and never
                     ' as an end.
                     If index = 1 Then
-                        _pointDictionary(Chr(739)) = Chr(782)
+                        _pointDictionary(ChrW(739)) = ChrW(782)
                     ElseIf index = point_count Then
-                        _pointDictionary(Chr(739)) = Chr(785)
+                        _pointDictionary(ChrW(739)) = ChrW(785)
                     Else
-                        _pointDictionary(Chr(739)) = String.Empty
+                        _pointDictionary(ChrW(739)) = String.Empty
                     End If
                 End If
 
@@ -398,11 +415,11 @@ Namespace UU_IO.Surpac
                 For Each i In Me.DValues
                     ' Each occurrence of the join character is replaced, so a D value can never
                     ' split into extra fields.
-                    record.Add(i.Replace(Chr(44), Chr(46)))
+                    record.Add(i.Replace(ChrW(44), ChrW(46)))
                 Next
             End If
 
-            Return String.Join(Chr(44), record)
+            Return String.Join(ChrW(44), record)
         End Function
 
         ''' <summary>
@@ -414,7 +431,7 @@ Namespace UU_IO.Surpac
 
         Public Shared Function EndOfFile() As SurpacStringRecord
             Dim list = New List(Of String)()
-            list.Add(Chr(488))
+            list.Add(ChrW(488))
             Return New SurpacStringRecord(0, 0, 0, 0, list)
         End Function
     End Class

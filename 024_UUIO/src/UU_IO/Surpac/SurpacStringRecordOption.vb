@@ -27,6 +27,16 @@ Namespace UU_IO.Surpac
         ''' <param name="name"></param>
         ''' <param name="string_number"></param>
         ''' <param name="d_values"></param>
+        Private Sub New()
+        End Sub
+
+        ''' <summary>
+        ''' An option read from a stream that Write filled.
+        ''' </summary>
+        Public Sub New(input_stream As Stream)
+            Me.Read(input_stream)
+        End Sub
+
         Public Sub New(name As String, string_number As Integer, d_values As List(Of String))
             Me.New()
 
@@ -63,7 +73,7 @@ Namespace UU_IO.Surpac
 #End Region
 
 #Region "IStreamable"
-        Private c_kversion As Integer
+        Private c_kversion As Integer = 1
 
         Public Sub Read(inputStream As Stream) Implements IStreamable.Read
             Dim DVJ As Integer ' disk version junk
@@ -134,7 +144,7 @@ Namespace UU_IO.Surpac
             Dim output_stream As MemoryStream
 
             output_stream = New MemoryStream()
-            Me.Write(output_stream, calmeZo.Aegis.Base.Version.VER_1_Beta_0)
+            Me.Write(output_stream, calmeZo.Aegis.Base.Version.MostRecent)
             ' Rewind is required, otherwise reading starts at the end of what was just written.
             output_stream.Seek(0, SeekOrigin.Begin)
             Clone = New SurpacStringRecordOption(output_stream)

@@ -87,7 +87,7 @@ Namespace UU_IO.Datamine.Readers
       ''''''''''''''''''''''''''''''''''''''''
       ' Handle a block model that is NOT rotated
       If Not IsBlockModelRotated() Then
-        BlockModel = New BlockModel(origin, blockModelSize, CInt(numberOfColumns), CInt(numberOfRows), CInt(numberOfLevels), attributeNames.ToArray, FileName)
+        _BlockModel = New BlockModel(origin, blockModelSize, CInt(numberOfColumns), CInt(numberOfRows), CInt(numberOfLevels), attributeNames.ToArray, FileName)
 
       Else
         ' Handle a block model that is rotated
@@ -124,7 +124,7 @@ Namespace UU_IO.Datamine.Readers
         Dim rotationAxis2 = FindField("rotaxis2").DefaultNumeric
         Dim rotationAxis3 = FindField("rotaxis3").DefaultNumeric
 
-        BlockModel = New BlockModel(origin, blockModelSize, CInt(numberOfColumns), CInt(numberOfRows), CInt(numberOfLevels), attributeNames.ToArray, FileName, CInt(rotationAxis1), CInt(rotationAxis2), CInt(rotationAxis3), rotationAngle1, rotationAngle2, rotationAngle3, offsetX, offsetY, offsetZ)
+        _BlockModel = New BlockModel(origin, blockModelSize, CInt(numberOfColumns), CInt(numberOfRows), CInt(numberOfLevels), attributeNames.ToArray, FileName, CInt(rotationAxis1), CInt(rotationAxis2), CInt(rotationAxis3), rotationAngle1, rotationAngle2, rotationAngle3, offsetX, offsetY, offsetZ)
       End If
 
       Dim ijkIndex = Fields.IndexOf(FindField("ijk"))

@@ -31,6 +31,11 @@ Namespace UU_IO.Datamine.Readers
             Public Sub New(ByVal message As String)
                 MyBase.New(message)
             End Sub
+
+            Public Sub New(ByVal message As String, ByVal filePath As String)
+                MyBase.New(message)
+                Me.FilePath = filePath
+            End Sub
 #End Region
 
             Public Property FilePath As String
@@ -224,7 +229,7 @@ Namespace UU_IO.Datamine.Readers
         End Sub
 
         Private Function GetMatchingFormat(ByVal fieldHeaders As IEnumerable(Of String)) As IDatamineRingFormat
-            For Each format In _expectedFormats
+            For Each format As IDatamineRingFormat In _expectedFormats
                 If format.IsExpectedFormat(fieldHeaders) Then Return format
             Next
             Return Nothing

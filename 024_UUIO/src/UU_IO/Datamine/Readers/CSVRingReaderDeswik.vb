@@ -9,9 +9,17 @@ Imports UUBase.Extensions
 
 Namespace UU_IO.Datamine.Readers
 Partial Public Class CSVRingReaderDeswik
-  Implements CalmeZoReader
+  Implements IDatamineRingFormat
 
 #Region "constants"
+
+  ''' <summary>
+  ''' The end of a hole that a point or column belongs to.
+  ''' </summary>
+  Private Enum Aspect As Integer
+    Collar = 0
+    Toe = 1
+  End Enum
 
   Public Const RINGID As String = "RingID"
   Public Const HOLEID As String = "HoleID"
@@ -74,7 +82,7 @@ Partial Public Class CSVRingReaderDeswik
     Dim value As Double = calmeZo.Utilities.Strings.StringExtensions.ExtractDouble(strDiameter)
     ' No radius is returned here, so the hole keeps its existing radius.
     If Double.IsNaN(value) Then 'treat NaN as an empty string
-      AddError(r, My.Resources.str_empty_Diameter)
+      AddError(r, My.Resources.StringResources.str_empty_Diameter)
       Return Nothing
     End If
 
@@ -154,7 +162,7 @@ Partial Public Class CSVRingReaderDeswik
     'PivotHeight from collar to pivot
     Dim pivotHeight As Double = ParseLength(r.Field(Of String)(CSVRingReaderDeswik.PIVOTHEIGHT))
     If Double.IsNaN(pivotHeight) Then
-      AddError(r, My.Resources.str_empty_Pivot_Height)
+      AddError(r, My.Resources.StringResources.str_empty_Pivot_Height)
       ' With no height, the pivot falls on the collar.
       pivotHeight = 0
     End If
@@ -196,13 +204,13 @@ Partial Public Class CSVRingReaderDeswik
 
     ' charge collar or toe cannot be empty
     If Double.IsNaN(collarAbs) OrElse Double.IsNaN(toeAbs) Then
-      AddError(r, String.Format(My.Resources.str_Charge_Collar_Or_Toe_Empty_Invalid, charge.Name, hole.Name))
+      AddError(r, String.Format(My.Resources.StringResources.str_Charge_Collar_Or_Toe_Empty_Invalid, charge.Name, hole.Name))
       Exit Sub
     End If
 
     ' charge collar cannot lie beyond the charge toe
     If collarAbs - toeAbs > Tolerance Then
-      AddError(r, String.Format(My.Resources.str_Charge_Collar_Or_Toe_Empty_Invalid, charge.Name, hole.Name))
+      AddError(r, String.Format(My.Resources.StringResources.str_Charge_Collar_Or_Toe_Empty_Invalid, charge.Name, hole.Name))
       Exit Sub
     End If
 
@@ -227,7 +235,7 @@ Partial Public Class CSVRingReaderDeswik
       modified = True
     End If
     If modified Then
-      AddError(r, My.Resources.str_Charge_Collar_Or_Toe_Outside_Hole)
+      AddError(r, My.Resources.StringResources.str_Charge_Collar_Or_Toe_Outside_Hole)
     End If
 
     charge.Collar = collarAbs
@@ -248,7 +256,7 @@ Partial Public Class CSVRingReaderDeswik
   End Function
 
 
-#Region "CalmeZoReader"
+#Region "IDatamineRingFormat"
 
 
 #Region "Public funcitons"
@@ -257,7 +265,7 @@ Partial Public Class CSVRingReaderDeswik
   ''' Besides checking, this sets hasXYZColumn and hasColumn, which Parse reads. It must therefore
   ''' run before Parse. The flags are only ever set, never cleared.
   ''' </summary>
-  Public Function IsExpectedFormat(headers As IEnumerable(Of String)) As Boolean Implements CalmeZoReader.IsExpectedFormat
+  Public Function IsExpectedFormat(headers As IEnumerable(Of String)) As Boolean Implements IDatamineRingFormat.IsExpectedFormat
     If Not mandatoryColumns.All(Function(p) headers.Contains(p, headerComparer)) Then Return False
 
     ' Separate X/Y/Z columns win. The combined XYZ column is used only when one of them is
@@ -286,13 +294,13 @@ Partial Public Class CSVRingReaderDeswik
     Return True
   End Function
 
-  Public Function Parse(dt As DataTable) As List(Of DatamineRing) Implements CalmeZoReader.Parse
+  Public Function Parse(dt As DataTable) As List(Of DatamineRing) Implements IDatamineRingFormat.Parse
 
     Dim rings As New List(Of DatamineRing)
 
     ' scan the datatable for empty ring IDs
     For Each r As DataRow In dt.AsEnumerable.Where(Function(row) String.IsNullOrWhiteSpace(row.Field(Of String)(RINGID))).Select(Function(row) row)
-      AddError(r, My.Resources.str_Ring_Id_empty)
+      AddError(r, My.Resources.StringResources.str_Ring_Id_empty)
     Next
 
     ' trawl all unique ring IDs
@@ -314,7 +322,7 @@ Partial Public Class CSVRingReaderDeswik
       Dim dumps As EnumerableRowCollection(Of DataRow) =
         holes.Where(Function(row) Not String.IsNullOrWhiteSpace(row.Field(Of String)(DUMP))).Select(Function(row) row)
       If dumps.Count = 0 Then
-        AddError(holes.First, String.Format(My.Resources.str_No_valid_dump, ringName))
+        AddError(holes.First, String.Format(My.Resources.StringResources.str_No_valid_dump, ringName))
         Continue For
       End If
       ' The ring's dump comes from its first row with a non-blank dump. A ring with no such row is
@@ -333,13 +341,13 @@ Partial Public Class CSVRingReaderDeswik
         newHole = Nothing
         Dim holeName As String = r.Field(Of String)(HOLEID)
         If String.IsNullOrWhiteSpace(holeName) Then
-          AddError(r, My.Resources.str_Hole_Id_empty)
+          AddError(r, My.Resources.StringResources.str_Hole_Id_empty)
           Continue For
         End If
 
         ' there will be a mix of empty dump and valid dump values.
         If String.IsNullOrWhiteSpace(r.Field(Of String)(DUMP)) Then
-          AddError(r, My.Resources.str_empty_Dump)
+          AddError(r, My.Resources.StringResources.str_empty_Dump)
           Continue For
         End If
         '''' get origin point
@@ -355,7 +363,7 @@ Partial Public Class CSVRingReaderDeswik
 
             AddCharge(newHole, r)
           Else
-            AddError(r, My.Resources.str_Cannot_find_collar_toe_points)
+            AddError(r, My.Resources.StringResources.str_Cannot_find_collar_toe_points)
           End If
           Continue For
         End If
@@ -401,7 +409,7 @@ Partial Public Class CSVRingReaderDeswik
         ' IndexOf.
         outlier.Add(ring)
       Else
-        AddError(holes.First, String.Format(My.Resources.str_No_valid_holes, ring.Name))
+        AddError(holes.First, String.Format(My.Resources.StringResources.str_No_valid_holes, ring.Name))
         Continue For
       End If
 
@@ -445,13 +453,13 @@ Partial Public Class CSVRingReaderDeswik
     Return rings
   End Function
 
-  Public ReadOnly Property FormatName As String Implements CalmeZoReader.FormatName
+  Public ReadOnly Property FormatName As String Implements IDatamineRingFormat.FormatName
     Get
       Return My.Resources.format_CVS_Deswik
     End Get
   End Property
 
-  Public ReadOnly Property Errors As List(Of Tuple(Of Integer, String)) Implements CalmeZoReader.Errors
+  Public ReadOnly Property Errors As List(Of Tuple(Of Integer, String)) Implements IDatamineRingFormat.Errors
     Get
       Return _errors
     End Get

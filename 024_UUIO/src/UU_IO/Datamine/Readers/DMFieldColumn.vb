@@ -3,6 +3,11 @@ Imports UU_IO.Datamine.Readers
 Namespace UU_IO.Datamine.Readers
 
     Public Class DMFieldColumn
+        Public Sub New(ByVal name As String, ByVal type As DataType)
+            Me.Name = name
+            Me.Type = type
+        End Sub
+
         Public Property Name As String
         ''' <summary>
         ''' An unset Type reads as numeric, because enum fields default to zero.

@@ -78,6 +78,10 @@ Public Class DatamineFileReader
 
     End Sub
 
+    Public Sub New(ByVal fileName As String)
+        Me.FileName = fileName
+    End Sub
+
     ''' <summary>
     ''' Is the file a rotated block model?
     ''' </summary>
@@ -247,10 +251,10 @@ Public Class DatamineFileReader
             Dim fieldDefaultNumeric As Single = 0
 
             Dim dataType As DMFieldColumn.DataType
-            If String.Compare(fieldType.ToUpper, "NUM") = 0 Then
+            If String.Compare(fieldType.Trim().ToUpper, "N") = 0 Then
                 dataType = DMFieldColumn.DataType.numeric
                 fieldDefaultNumeric = reader.ReadSingle
-            ElseIf String.Compare(fieldType.ToUpper, "ALPHA") = 0 Then
+            ElseIf String.Compare(fieldType.Trim().ToUpper, "A") = 0 Then
                 dataType = DMFieldColumn.DataType.alphanumeric
                 reader.ReadBytes(4)
             Else
@@ -443,10 +447,10 @@ Public Class DatamineFileReader
             Dim fieldDefaultNumeric As Double = 0
 
             Dim dataType As DMFieldColumn.DataType
-            If String.Compare(fieldType.ToUpper, "NUM") = 0 Then
+            If String.Compare(fieldType.Trim().ToUpper, "N") = 0 Then
                 dataType = DMFieldColumn.DataType.numeric
                 fieldDefaultNumeric = reader.ReadDouble
-            ElseIf String.Compare(fieldType.ToUpper, "ALPHA") = 0 Then
+            ElseIf String.Compare(fieldType.Trim().ToUpper, "A") = 0 Then
                 dataType = DMFieldColumn.DataType.alphanumeric
                 reader.ReadBytes(8)
             Else

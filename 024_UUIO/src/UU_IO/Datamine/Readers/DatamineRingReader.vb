@@ -157,6 +157,11 @@ Namespace UU_IO.Datamine.Readers
                 MyBase.New(message)
             End Sub
 
+            Public Sub New(ByVal message As String, ByVal filePath As String)
+                MyBase.New(message)
+                Me.FilePath = filePath
+            End Sub
+
             Private _filePath As String
 
             Public Property FilePath() As String

@@ -31,6 +31,14 @@ Public Class StringReader
     End Sub
 
     ''' <summary>
+    ''' Coordinates are converted to the converter's base unit; Nothing keeps them as read.
+    ''' </summary>
+    Public Sub New(ByVal fileName As String, ByVal units As UnitConverter)
+        MyBase.New(fileName)
+        Me.units = units
+    End Sub
+
+    ''' <summary>
     ''' The strings read from the file.
     ''' </summary>
     ''' <value>Strings constructed from the values loaded from the file.</value>
@@ -84,14 +92,14 @@ Public Class StringReader
         Me.m_stringsAndAttributes = New List(Of Tuple(Of PiecewiseLinearPath3, Double()))
 
         ' Get index of X, Y, Z coordinates, Ids, Color, and any attribute columns
-        Dim xIdx As Integer = GetColumnIndexByName("X")
-        Dim yIdx As Integer = GetColumnIndexByName("Y")
-        Dim zIdx As Integer = GetColumnIndexByName("Z")
-        Dim idIdx As Integer = GetColumnIndexByName("ID")
-        Dim subIdx As Integer = GetColumnIndexByName("SUBID")
+        Dim xIdx As Integer = GetColumnIndexByName("XC")
+        Dim yIdx As Integer = GetColumnIndexByName("YC")
+        Dim zIdx As Integer = GetColumnIndexByName("ZC")
+        Dim idIdx As Integer = GetColumnIndexByName("LENGTH")
+        Dim subIdx As Integer = GetColumnIndexByName("IPATH")
         ' A missing Color column leaves colorIdx at -1, because Find yields Nothing and IndexOf
         ' then finds no match. Colour handling is skipped in that case.
-        Dim colorIdx As Integer = GetColumnIndexByName("Color")
+        Dim colorIdx As Integer = GetColumnIndexByName("ICODE")
 
         Dim perStringAttributeColumnsToRead As Integer() = Nothing
         ' What about attribute columns?
@@ -206,7 +214,7 @@ Public Class StringReader
                               End Function)
     End Function
 
-    Private Shared ReadOnly reservedAttributeColumnNames As String() = {"X", "Y", "Z", "ID", "SUBID"}
+    Private Shared ReadOnly reservedAttributeColumnNames As String() = {"XC", "YC", "ZC", "LENGTH", "IPATH"}
     Protected Overrides Sub OnFieldColumnsProcessed()
         MyBase.OnFieldColumnsProcessed()
 

@@ -75,16 +75,16 @@ Namespace UU_IO.Datamine.Readers
       For Each field As DMFieldColumn In Fields
         ' Names are trimmed and compared ignoring case, so padded or lower-case field names still
         ' match.
-        If String.Compare(field.Name.Trim(), "FIELD_X", True) = 0 Then
+        If String.Compare(field.Name.Trim(), "XC", True) = 0 Then
           _columnIds.X = index
           found += 1
-        ElseIf String.Compare(field.Name.Trim(), "FIELD_Y", True) = 0 Then
+        ElseIf String.Compare(field.Name.Trim(), "YC", True) = 0 Then
           _columnIds.Y = index
           found += 1
-        ElseIf String.Compare(field.Name.Trim(), "FIELD_Z", True) = 0 Then
+        ElseIf String.Compare(field.Name.Trim(), "ZC", True) = 0 Then
           _columnIds.Z = index
           found += 1
-        ElseIf String.Compare(field.Name.Trim(), "FIELD_ID", True) = 0 Then
+        ElseIf String.Compare(field.Name.Trim(), "PTNUM", True) = 0 Then
           _columnIds.Id = index
           found += 1
         ElseIf String.Compare(field.Name.Trim(), "FIELD_TYPE", True) = 0 Then

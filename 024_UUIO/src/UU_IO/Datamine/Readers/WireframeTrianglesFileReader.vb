@@ -27,17 +27,17 @@ Namespace UU_IO.Datamine.Readers
 
             Public Property FOURTHINDEX As Integer
 
-            Public Property GROUPINDEX As Integer
+            Public Property GROUPINDEX As Integer = -1
 
-            Public Property SURFACEINDEX As Integer
+            Public Property SURFACEINDEX As Integer = -1
 
-            Public Property SURFACEIDINDEX As Integer
+            Public Property SURFACEIDINDEX As Integer = -1
 
-            Public Property IDINDEX As Integer
+            Public Property IDINDEX As Integer = -1
 
-            Public Property M4DNUMINDEX As Integer
+            Public Property M4DNUMINDEX As Integer = -1
 
-            Public Property COLORINDEX As Integer
+            Public Property COLORINDEX As Integer = -1
 
 #End Region
 
@@ -102,16 +102,16 @@ Namespace UU_IO.Datamine.Readers
             Dim field_count As Integer = 0
             Dim fld As DMFieldColumn
             For Each fld In Me.Fields
-                If String.Compare(fld.Name.Trim, "FIELD1", True) = 0 Then
+                If String.Compare(fld.Name.Trim, "INODE1", True) = 0 Then
                     Me._fieldIndices.FIRSTINDEX = field_count
                     recognized_fields += 1
-                ElseIf String.Compare(fld.Name.Trim, "FIELD2", True) = 0 Then
+                ElseIf String.Compare(fld.Name.Trim, "INODE2", True) = 0 Then
                     Me._fieldIndices.SECONDINDEX = field_count
                     recognized_fields += 1
-                ElseIf String.Compare(fld.Name.Trim, "FIELD3", True) = 0 Then
+                ElseIf String.Compare(fld.Name.Trim, "INODE3", True) = 0 Then
                     Me._fieldIndices.THIRDINDEX = field_count
                     recognized_fields += 1
-                ElseIf String.Compare(fld.Name.Trim, "FIELD4", True) = 0 Then
+                ElseIf String.Compare(fld.Name.Trim, "ITRIANG", True) = 0 Then
                     Me._fieldIndices.FOURTHINDEX = field_count
                     recognized_fields += 1
                 ElseIf String.Compare(fld.Name.Trim, "GROUPFIELD", True) = 0 Then
@@ -124,7 +124,7 @@ Namespace UU_IO.Datamine.Readers
                     Me._fieldIndices.IDINDEX = field_count
                 ElseIf String.Compare(fld.Name.Trim, "M4DNUMFIELD", True) = 0 Then
                     Me._fieldIndices.M4DNUMINDEX = field_count
-                ElseIf String.Compare(fld.Name.Trim, "COLORFIELD1", True) = 0 OrElse
+                ElseIf String.Compare(fld.Name.Trim, "ICODE", True) = 0 OrElse
                        String.Compare(fld.Name.Trim, "COLORFIELD2", True) = 0 Then
                     ' Both colour names share one index, so whichever appears later in Fields
                     ' wins.

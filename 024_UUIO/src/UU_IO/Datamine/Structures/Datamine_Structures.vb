@@ -44,6 +44,13 @@ End Class
 
 <LicenseProvider(GetType(ComponentLicenseProvider))>
 Public Class WireframePoint
+    Public Sub New(ByVal id As Integer, ByVal x As Double, ByVal y As Double, ByVal z As Double)
+        Me.ID = id
+        Me.X = x
+        Me.Y = y
+        Me.Z = z
+    End Sub
+
     Public Property X As Double
     Public Property Y As Double
     Public Property Z As Double
@@ -82,6 +89,13 @@ End Class
 ''' <remarks></remarks>
 <LicenseProvider(GetType(ComponentLicenseProvider))>
 Public Class WireframeTriangle
+    Public Sub New(ByVal pid1 As Integer, ByVal pid2 As Integer, ByVal pid3 As Integer, ByVal id As Integer)
+        Me.PID1 = pid1
+        Me.PID2 = pid2
+        Me.PID3 = pid3
+        Me.ID = id
+    End Sub
+
     Public Property ID As Integer
     ''' <summary>
     ''' PointID of the first vertex

@@ -102,11 +102,11 @@ Namespace UU_IO.Datamine.Writers
                 ' This record counter counts from 1 and is separate from the per-mesh TriangleID
                 ' written later in the record.
                 currentTriangleID = currentTriangleID + 1
-                writer.Write(CDbl(currentTriangleID))
                 triangleData.MoveNext()
                 writer.Write(CDbl(triangleData.Current.P1))
                 writer.Write(CDbl(triangleData.Current.P2))
                 writer.Write(CDbl(triangleData.Current.P3))
+                writer.Write(CDbl(currentTriangleID))
                 writer.Write(CDbl(triangleData.Current.TriangleID))
                 writer.Write(CDbl(triangleData.Current.ColorIndex))
             End Sub
@@ -266,10 +266,10 @@ Namespace UU_IO.Datamine.Writers
             triangles.MoveNext()
             ' Triangle numbers count from 1.
             currentTriangleID = currentTriangleID + 1
-            writer.Write(CDbl(currentTriangleID))
             writer.Write(CDbl(triangles.Current.P1))
             writer.Write(CDbl(triangles.Current.P2))
             writer.Write(CDbl(triangles.Current.P3))
+            writer.Write(CDbl(currentTriangleID))
         End Sub
 
         Protected Overrides ReadOnly Property RecordCount As Integer

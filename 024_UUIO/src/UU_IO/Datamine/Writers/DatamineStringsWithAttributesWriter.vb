@@ -78,7 +78,7 @@ Namespace UU_IO.Datamine.Writers
                     ' as attribute_lengths does in Fields. Every key must also exist in each
                     ' path's dictionary.
                     For Each header_tag As String In _attributeOrder
-                        Dim text As String = UnicodeToASCII(
+                        Dim text As String = StringExtensions.UnicodeToASCII(
                             (_stringsWithAttributes.Current.Item2(header_tag)))
                         ' For example, a length of 8 with text "ABCDEF" writes "ABCD" and then
                         ' "EF" padded with spaces.

@@ -12,6 +12,27 @@ Namespace UU_IO.Datamine.Writers
     Protected MustOverride ReadOnly Property RecordCount() As Integer
     Protected MustOverride Sub writeNextRecord(ByVal writer As BinaryWriter)
 
+    ''' <summary>
+    ''' Datamine field names of block model and point files.
+    ''' </summary>
+    Protected Const NAME_SUBCODE As String = "IJK"
+    Protected Const NX_SUBCODE As String = "XC"
+    Protected Const NY_SUBCODE As String = "YC"
+    Protected Const NZ_SUBCODE As String = "ZC"
+    Protected Const SIZE_X_SUBCODE As String = "XINC"
+    Protected Const SIZE_Y_SUBCODE As String = "YINC"
+    Protected Const SIZE_Z_SUBCODE As String = "ZINC"
+    Protected Const ANGLE1_SUBCODE As String = "ANGLE1"
+    Protected Const ANGLE2_SUBCODE As String = "ANGLE2"
+    Protected Const ANGLE3_SUBCODE As String = "ANGLE3"
+    Protected Const AXIS1_SUBCODE As String = "ROTAXIS1"
+    Protected Const AXIS2_SUBCODE As String = "ROTAXIS2"
+    Protected Const AXIS3_SUBCODE As String = "ROTAXIS3"
+    Protected Const X_SUBCODE As String = "XPT"
+    Protected Const Y_SUBCODE As String = "YPT"
+    Protected Const Z_SUBCODE As String = "ZPT"
+    Protected Const INSIDE_SUBCODE As String = "INSIDE"
+
     Private WordsPerRecord As Integer
     Private RecordsPerRecord As Integer
     Private strFileName As String
@@ -19,6 +40,17 @@ Namespace UU_IO.Datamine.Writers
 
     Shared Sub New()
         System.ComponentModel.LicenseManager.Validate(GetType(DatamineWriter))
+    End Sub
+
+    Protected Sub New(ByVal fileName As String)
+        Me.strFileName = fileName
+    End Sub
+
+    ''' <summary>
+    ''' Writes to the stream instead of a file; the stream is closed when writing ends.
+    ''' </summary>
+    Protected Sub New(ByVal stream As Stream)
+        Me.outStream = stream
     End Sub
 
     Public Sub write()
@@ -68,7 +100,7 @@ Namespace UU_IO.Datamine.Writers
         writer.Write(strComment.ToCharArray())
         writer.Write(strComment.ToCharArray())
 
-        Dim strl As List(Of [String]) = Tokenize("", 4)
+        Dim strl As List(Of [String]) = If(Tokenize("", 4), New List(Of [String]))
         strl = strl.AdjustListToLength(16, " "c, 4)
 
         For Each s As [String] In strl
@@ -128,6 +160,14 @@ Namespace UU_IO.Datamine.Writers
             System.ComponentModel.LicenseManager.Validate(GetType(DMField))
         End Sub
 
+        Public Sub New(ByVal isNumeric As Boolean, ByVal name As String, ByVal fieldPosition As Integer, ByVal wordNumber As Integer, ByVal defaultNumericValue As Double)
+            Me.IsNumeric = isNumeric
+            Me.Name = name
+            Me.FieldPosition = fieldPosition
+            Me.WordNumber = wordNumber
+            Me.DefaultNumericValue = defaultNumericValue
+        End Sub
+
         Public Sub write(ByVal writer As BinaryWriter)
             '7 words
             '2 words - name, format, position, word number, spare, miss value
@@ -143,9 +183,9 @@ Namespace UU_IO.Datamine.Writers
             writer.Write(nameChars, 4, 4)
             writer.Write(strEmpt.ToCharArray())
             If IsNumeric Then
-                writer.Write(("").PadRight(8, " "c).ToCharArray())
+                writer.Write(("N").PadRight(8, " "c).ToCharArray())
             Else
-                writer.Write(("").PadRight(8, " "c).ToCharArray())
+                writer.Write(("A").PadRight(8, " "c).ToCharArray())
             End If
 
             writer.Write(CDbl(FieldPosition))
