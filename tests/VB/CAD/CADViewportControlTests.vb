@@ -15,7 +15,7 @@ Namespace CAD
         <Fact>
         Public Sub MeshAndPathAddedToViewportAreFoundAmongItsEntities()
             Using viewport As New CADViewportControl()
-                Dim box As New CADMesh(UUBase.Common.Math.Geometry.Mesh.CreateBox(New Point3(0, 0, 0), New Point3(2, 1, 1)), Color.Red)
+                Dim box As New CADMesh(Global.UUBase.Common.Math.Geometry.Mesh.CreateBox(New Point3(0, 0, 0), New Point3(2, 1, 1)), Color.Red)
                 Dim path As New CADLinearPath(New List(Of Point3) From {New Point3(0, 0, 0), New Point3(5, 0, 0)}, Color.Blue)
                 viewport.CADMeshes.Add(box)
                 viewport.CADPaths.Add(path)
@@ -26,8 +26,8 @@ Namespace CAD
                 Assert.Contains(path.BlockReference, entities)
                 ' Both stand where they were drawn: the scene spans the box and the path.
                 entities.UpdateBoundingBox()
-                Assert.Equal(New Double() {0, 0, 0}, entities.BoxMin.ToArray().Select(Function(v) Math.Round(v, 9)))
-                Assert.Equal(New Double() {5, 1, 1}, entities.BoxMax.ToArray().Select(Function(v) Math.Round(v, 9)))
+                Assert.Equal(New Double() {0, 0, 0}, entities.BoxMin.ToArray().Select(Function(v) System.Math.Round(v, 9)))
+                Assert.Equal(New Double() {5, 1, 1}, entities.BoxMax.ToArray().Select(Function(v) System.Math.Round(v, 9)))
 
                 viewport.CADMeshes.Remove(box)
                 Assert.DoesNotContain(box.BlockReference, entities)
@@ -52,6 +52,23 @@ Namespace CAD
                 Assert.Equal(view.Rotation, camera.Rotation)
                 Assert.Equal(view.ProjectionMode, camera.ProjectionMode)
                 Assert.Equal(3.0, camera.ZoomFactor)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub MeshWrittenToStreamReadsBackWithItsColourAndStyle()
+            Dim box As New CADMesh(Global.UUBase.Common.Math.Geometry.Mesh.CreateBox(New Point3(0, 0, 0), New Point3(2, 1, 1)), Color.FromArgb(200, 10, 20, 30))
+            box.ReportStyle.OutlineColor = Color.Green
+            Using stream As New IO.MemoryStream()
+                box.writeToStream(stream, calmeZo.Aegis.Base.Version.MostRecent)
+                stream.Position = 0
+                Dim read As New CADMesh(stream)
+                Assert.Equal(box.Color, read.Color)
+                Assert.Equal(Color.Green.ToArgb(), read.ReportStyle.OutlineColor.ToArgb())
+                Assert.Equal(box.points.Length, read.points.Length)
+                Assert.True(read.Visible)
+                Assert.Equal(2.0, read.Volume, 9)
+                Assert.Equal(stream.Length, stream.Position)
             End Using
         End Sub
 
