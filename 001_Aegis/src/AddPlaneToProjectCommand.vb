@@ -13,6 +13,11 @@ Public Class AddPlaneToProjectCommand
     Private _project As Project
     Private _plane As AegisPlane
 
+    Public Sub New(project As Project, plane As AegisPlane)
+        _project = project
+        _plane = plane
+    End Sub
+
     Public ReadOnly Property CommandName As String Implements IUndoableCommand.CommandName
         Get
             Return My.Resources.UI_Strings.str_Create_Plane
@@ -47,11 +52,11 @@ Public Class AddPlaneToProjectCommand
         Return Convert.ToInt32(GetErrorCode) = 0
     End Function
 
-    Public Function CanUndo() As Boolean Implements IUndoableCommand.CanUndo
+    Public Function CanUndo() As Boolean
         Return Convert.ToInt32(GetUndoErrorCode) = 0
     End Function
 
-    Public Function GetUndoErrorCode() As [Enum] Implements IUndoableCommand.GetUndoErrorCode
+    Public Function GetUndoErrorCode() As [Enum]
         If _project Is Nothing Then Return Errors.NullProject
         If _project.CADPlanes Is Nothing Then Return Errors.NullCADPlanes
         ' Membership is by reference, so a distinct but equal plane does not count as present.

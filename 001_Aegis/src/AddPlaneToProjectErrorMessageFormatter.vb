@@ -5,6 +5,12 @@
 Public Class AddPlaneToProjectErrorMessageFormatter
     Implements UUBase.Commands.IErrorCodeMessageFormatter
 
+    Public ReadOnly Property ErrorCodeType As Type Implements UUBase.Commands.IErrorCodeMessageFormatter.ErrorCodeType
+        Get
+            Return GetType(AddPlaneToProjectCommand.Errors)
+        End Get
+    End Property
+
     Public Function GetErrorString(ByVal errorCode As [Enum]) As String Implements UUBase.Commands.IErrorCodeMessageFormatter.GetErrorString
         Dim msg As String
         ' Nothing or an enum of another type makes IsDefined throw.

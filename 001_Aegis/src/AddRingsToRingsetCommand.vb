@@ -118,13 +118,19 @@ Public Class AddRingsToRingsetCommand : Inherits AbstractUndoableCommand
     ''' </summary>
     Public Class ErrorMessageFormatter : Implements UUBase.Commands.IErrorCodeMessageFormatter
 
+        Public ReadOnly Property ErrorCodeType As Type Implements UUBase.Commands.IErrorCodeMessageFormatter.ErrorCodeType
+            Get
+                Return GetType(ErrorCodes)
+            End Get
+        End Property
+
         Public Function GetErrorString(errorCode As [Enum]) As String Implements UUBase.Commands.IErrorCodeMessageFormatter.GetErrorString
             Dim result As String
             ' Values not defined in ErrorCodes get the generic unknown-error text.
             If Not [Enum].IsDefined(GetType(ErrorCodes), errorCode) Then
                 result = My.Resources.UI_Strings.str_An_unknown_error_occurred_while
             Else
-                Dim num As ErrorCodes = CInt(errorCode)
+                Dim num As ErrorCodes = CType(Convert.ToInt32(errorCode), ErrorCodes)
                 Select Case num
                     Case ErrorCodes.CommonCommandErrors_NoProject
                         result = My.Resources.UI_Strings.str_The_source_project_cannot_be_found

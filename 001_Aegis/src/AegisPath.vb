@@ -13,13 +13,19 @@ Partial Public Class AegisPath
     Implements IGroupable
 
 
-    Public Sub New(ByVal points As ICollection(Of Common.Math.Geometry.Point3), ByVal color As Color, ByVal id As String, ByVal SourceFile As String)
+    Public Sub New(ByVal points As ICollection(Of UUBase.Common.Math.Geometry.Point3), ByVal color As Color, ByVal id As String, ByVal SourceFile As String)
         MyBase.New(points, color)
         m_id = id
         m_importDate = DateTime.Now
         m_sourceFile = SourceFile
         m_descriptiveTags = New List(Of String)
 
+    End Sub
+
+    ''' <summary>Reads a path written by WriteToStream: the CAD path, then this class's versioned block.</summary>
+    Public Sub New(ByVal inputStream As Stream)
+        MyBase.New(inputStream)
+        ReadFromStreamCore(inputStream)
     End Sub
 
     Public Const PI_POINT_COUNT As String = "PointCount"
@@ -108,9 +114,9 @@ Partial Public Class AegisPath
 
 
     Public Function transform(ByVal transformation(,) As Double) As AegisPath
-        Dim tp As List(Of Common.Math.Geometry.Point3) = New List(Of Common.Math.Geometry.Point3)()
-        For Each pt As Common.Math.Geometry.Point3 In Points
-            tp.Add(Common.Math.Geometry.Point3Extensions.transform(pt, transformation))
+        Dim tp As List(Of UUBase.Common.Math.Geometry.Point3) = New List(Of UUBase.Common.Math.Geometry.Point3)()
+        For Each pt As UUBase.Common.Math.Geometry.Point3 In Points
+            tp.Add(UUBase.Common.Math.Geometry.Point3Extensions.transform(pt, transformation))
         Next
         ' Keeps the id, source file and group. The import date resets to now, and tags, report
         ' style and visibility are not carried over.
@@ -154,7 +160,7 @@ Partial Public Class AegisPath
         ' older formats keep their current values.
         If version >= 2 Then m_groupName = br.ReadString
         If version >= 3 Then _visible = br.ReadBoolean
-        If version >= 4 Then _reportStyle = Common.Serialization.BinaryReaderExtensions.ReadLineStyle(br)
+        If version >= 4 Then _reportStyle = UUBase.Common.Serialization.BinaryReaderExtensions.ReadLineStyle(br)
         If version >= 5 Then
             Dim descriptiveTagsCount = br.ReadInt32()
             ' The list is replaced rather than appended to. A count of 0 gives an empty list,
@@ -189,7 +195,7 @@ Partial Public Class AegisPath
         ' The format table holds only formats 4 and 5, so the group, visibility and report
         ' style are always written.
         bw.Write(_visible)
-        Common.Serialization.BinaryWriterExtensions.Write(bw, If(_reportStyle Is Nothing, New UUBase.Common.ObjectStyles.LineStyle2, _reportStyle))
+        UUBase.Common.Serialization.BinaryWriterExtensions.Write(bw, If(_reportStyle Is Nothing, New UUBase.Common.ObjectStyles.LineStyle2, _reportStyle))
         If version >= 5 Then
             ' A null tag list is written as a count of 0 and reads back as an empty list.
             bw.Write(If(m_descriptiveTags Is Nothing, 0, m_descriptiveTags.Count))
@@ -237,6 +243,6 @@ Partial Public Class AegisPath
     Public Shadows Function Clone() As AegisPath
         ' Points and tags are copied item by item, so the clone shares no point or tag objects
         ' with this path.
-        Return New AegisPath(points.Select(Function(pt) Common.Math.Geometry.Point3Extensions.Clone(pt)).ToList(), color, Me.Id, Me.SourceFile, Me.ImportDate, Me.GroupName, Me.Visible, ReportStyle.Clone, DescriptiveTags.Select(Function(t) String.Copy(t)).ToList)
+        Return New AegisPath(points.Select(Function(pt) UUBase.Common.Math.Geometry.Point3Extensions.Clone(pt)).ToList(), color, Me.Id, Me.SourceFile, Me.ImportDate, Me.GroupName, Me.Visible, ReportStyle.Clone, DescriptiveTags.Select(Function(t) String.Copy(t)).ToList)
     End Function
 End Class

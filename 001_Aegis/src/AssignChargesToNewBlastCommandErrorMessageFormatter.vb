@@ -8,7 +8,7 @@ Public Class AssignChargesToNewBlastCommandErrorMessageFormatter
 Implements IErrorCodeMessageFormatter
 	Public Function GetErrorString(errorCode As [Enum]) As String Implements IErrorCodeMessageFormatter.GetErrorString
 		Dim result = My.Resources.UI_Strings.str_An_unknown_error_has_occurred
-		Dim theCode = CType(CType(errorCode, Integer), AbstractUndoableCommand.ErrorCodes)
+		Dim theCode = CType(Convert.ToInt32(errorCode), AbstractUndoableCommand.ErrorCodes)
 		' Values not defined in ErrorCodes, and defined codes with no case below, keep the
 		' unknown-error message.
 		If [Enum].IsDefined(Me.ErrorCodeType, errorCode) Then

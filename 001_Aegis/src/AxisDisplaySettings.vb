@@ -20,7 +20,7 @@ Public Class AxisDisplaySettings
     ''' <summary>
     ''' Public, so callers can raise a change for any name, including one that matches no property.
     ''' </summary>
-    Public Sub OnPropertyChanged(property_str As String) Implements IBindableObject.OnPropertyChanged
+    Public Sub OnPropertyChanged(property_str As String)
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(property_str))
     End Sub
 

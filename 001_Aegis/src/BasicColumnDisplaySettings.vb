@@ -65,7 +65,7 @@ Partial Public Class BasicColumnDisplaySettings
     Public Overridable Function CloneBindableObject() As IBindableObject Implements IBindableObject.Clone
         Return Clone()
     End Function
-    Public Overridable Sub Load(ByVal item As IBindableObject)
+    Public Overridable Sub Load(ByVal item As IBindableObject) Implements IBindableObject.Load
         ' A source of any other type leaves this object unchanged, and only visibility and
         ' identifier are copied.
         Dim objSource As BasicColumnDisplaySettings = TryCast(item, BasicColumnDisplaySettings)

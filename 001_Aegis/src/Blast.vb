@@ -603,6 +603,21 @@ Partial Public Class Blast
     ''' matching change there. Blocks are gated by file version, so older files leave later
     ''' fields at their defaults.
     ''' </summary>
+    ''' <summary>A new blast under the name given, shown, without charges or reports yet.</summary>
+    Public Sub New(id As String)
+        MyBase.New(id)
+        _binaryReports = New ObservableCollection(Of BinaryReport)
+        _visible = True
+    End Sub
+
+    ''' <summary>Reads a blast written by WriteToStream.</summary>
+    Public Sub New(stream As Stream)
+        MyBase.New()
+        _binaryReports = New ObservableCollection(Of BinaryReport)
+        _visible = True
+        LoadFromStream(stream)
+    End Sub
+
     Private Sub LoadFromStream(stream As IO.Stream)
         Try
             ' base class
@@ -680,12 +695,12 @@ Partial Public Class Blast
 
     Public Overloads Sub WriteToStream(outputStream As Stream,
                                        saveAsReleaseVersion As Version)
-        ' Release 7.0.5 E gets format 5, which has no colour block; 7.0.6 H and later get
+        ' Release 2022.6 gets format 5, which has no colour block; 2023.1 and later get
         ' format 6. Any other release throws rather than writing a format it cannot read.
         Select Case saveAsReleaseVersion
-            Case Version.VERSION_7_0_5_E_2022
+            Case calmeZo.Aegis.Base.Version.Aegis_2022_6
                 WriteVersion(5, outputStream, saveAsReleaseVersion)
-            Case >= Version.VERSION_7_0_6_H_2023
+            Case >= calmeZo.Aegis.Base.Version.Aegis_2023_1
                 WriteVersion(6, outputStream, saveAsReleaseVersion)
             Case Else
                 Throw New VersionToWriteNotSupportedException(Me)
@@ -775,7 +790,7 @@ Partial Public Class Blast
     ''' </summary>
     Public Function Clone() As Blast
         Dim ms As New IO.MemoryStream
-        Me.WriteToStream(ms, Version.VERSION_10_0_0_A_2023)
+        Me.WriteToStream(ms, calmeZo.Aegis.Base.Version.MostRecent)
         ms.Seek(0, SeekOrigin.Begin)
         Dim retVal As New Blast(ms)
         Return retVal

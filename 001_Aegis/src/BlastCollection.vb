@@ -6,6 +6,10 @@ Imports UUBase.Common.DataStructures
 Public Class BlastCollection
     Inherits ObservableCollectionWithElementPropertyChanged(Of Blast)
 
+    Public Sub New(scenario As Scenario)
+        _scenario = scenario
+    End Sub
+
 #Region "Properties"
 
     Private _scenario As Scenario

@@ -5,7 +5,7 @@ Public Class BlastManagementFormSettings
   Implements IBindableObject
   Implements ComponentModel.INotifyPropertyChanged
 
-  Public Event PropertyChanged As PropertyChangedEventHandler Implements IBindableObject.PropertyChanged, INotifyPropertyChanged.PropertyChanged
+  Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
   Public Sub OnPropertyChanged(str As String)
     RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(str))

@@ -343,7 +343,7 @@ Partial Public Class BlastManagementPlanViewSettings
         Return _clone
     End Function
 
-    Public Sub Load(settings As IBindableObject)
+    Public Sub Load(settings As IBindableObject) Implements IBindableObject.Load
         ' Only another BlastManagementPlanViewSettings is accepted. Any other type, or Nothing, is
         ' ignored without raising events.
         Dim _blastPlanSettings = TryCast(settings, BlastManagementPlanViewSettings)

@@ -142,7 +142,7 @@ Public Class BlastManagementRingViewSettings
         Return l_clone
     End Function
 
-    Public Sub Load(settings As IBindableObject)
+    Public Sub Load(settings As IBindableObject) Implements IBindableObject.Load
         Dim l_settings = TryCast(settings, BlastManagementRingViewSettings)
         ' Any other type is ignored, and no update events are raised.
         If l_settings Is Nothing Then Exit Sub

@@ -201,6 +201,11 @@ Public Class RemoveBlastFromScenarioCommand
     Dim UsedComparisons As Dictionary(Of Comparison, Integer)
     Dim allBlastsBeforeRemoval As List(Of Blast)
 
+    Public Sub New(scenario As Scenario, blast As Blast)
+        m_scenario = scenario
+        m_blast = blast
+    End Sub
+
 
     Public Overrides ReadOnly Property CommandName As String
         Get
@@ -327,6 +332,11 @@ Public Class UpdateBlastNameCommand
     Private _backupText As String
     Private _newText As String
 
+    Public Sub New(blast As Blast, newName As String)
+        m_blast = blast
+        _newText = newName
+    End Sub
+
     Public Overrides ReadOnly Property CommandName As String
         Get
             Return My.Resources.UI_Strings.str_ChangeBlastName
@@ -383,6 +393,15 @@ Public Class RingEntityBackup
     Private _ringEntityDeepClone As RingEntity
     Private _ringBackup As RingBackup
 
+    ''' <summary>The ring entity, a deep copy of it, and a backup of its ring, taken now.</summary>
+    Public Sub New(ringEntity As RingEntity)
+        _ringEntity = ringEntity
+        If ringEntity IsNot Nothing Then
+            _ringEntityDeepClone = RingEntityBinarySerialization.BinaryStreamClone(ringEntity)
+            _ringBackup = New RingBackup(ringEntity.Ring)
+        End If
+    End Sub
+
     Public ReadOnly Property RingEntity As RingEntity
         Get
             Return _ringEntity
@@ -408,6 +427,46 @@ Public Class RingEntityBackup
         Else
             RingEntity.Restore(Me)
         End If
+    End Sub
+
+End Class
+
+
+''' <summary>
+''' A copy of a ring's contents (plane, pivots, holes with their charges and priming points, and
+''' slot) taken when the ring is backed up. Restore puts a copy of them back into the same ring,
+''' so the backup can be restored again.
+''' </summary>
+Public Class RingBackup
+
+    Private ReadOnly _copy As Ring
+
+    Public Sub New(ring As Ring)
+        Me.Ring = ring
+        If ring IsNot Nothing Then _copy = ring.Clone()
+    End Sub
+
+    Public ReadOnly Property Ring As Ring
+
+    Public Sub Restore()
+        If Ring Is Nothing OrElse _copy Is Nothing Then Return
+        Dim restored = _copy.Clone()
+        Ring.plane = restored.plane
+        Ring.Location = restored.Location
+        Ring.UseFixedPivots = restored.UseFixedPivots
+        Ring.FixedPivots = restored.FixedPivots
+        Ring.PivotPoints.Clear()
+        Ring.PivotPoints.AddRange(restored.PivotPoints)
+        Dim holes = restored.Holes.ToList()
+        restored.Holes.Clear()
+        Ring.Holes.Clear()
+        For Each h In holes
+            Ring.Holes.Add(h)
+        Next
+        Ring.UnDrilledHoles.Clear()
+        Ring.UnDrilledHoles.AddRange(restored.UnDrilledHoles)
+        Ring.Slot = restored.Slot
+        If Ring.Slot IsNot Nothing Then Ring.Slot.Ring = Ring
     End Sub
 
 End Class

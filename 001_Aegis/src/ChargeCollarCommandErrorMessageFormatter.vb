@@ -20,7 +20,7 @@ Public Class ChargeCollarCommandErrorMessageFormatter
 
     Public Function GetErrorString(ByVal errorCode As [Enum]) As String Implements IErrorCodeMessageFormatter.GetErrorString
         Dim result = My.Resources.UI_Strings.str_An_unknown_error_has_occurred
-        Dim theCode = CType(CType(errorCode, Integer), AbstractUndoableCommand.ErrorCodes)
+        Dim theCode = CType(Convert.ToInt32(errorCode), AbstractUndoableCommand.ErrorCodes)
         ' Values not defined in ErrorCodes, and defined codes with no case below, return the
         ' unknown-error text.
         If [Enum].IsDefined(Me.ErrorCodeType, errorCode) Then

@@ -22,7 +22,7 @@ Public Class ChargeDiameterCommandErrorMessageFormatter
         ' This default is returned only for values not defined in ErrorCodes. Defined codes
         ' without a case get the other unknown-error text from Case Else.
         Dim result = My.Resources.UI_Strings.str_An_unknown_error_has_occurred_while
-        Dim theCode = CType(CType(errorCode, Integer), AbstractUndoableCommand.ErrorCodes)
+        Dim theCode = CType(Convert.ToInt32(errorCode), AbstractUndoableCommand.ErrorCodes)
         If [Enum].IsDefined(Me.ErrorCodeType, errorCode) Then
             Select Case theCode
                 Case AbstractUndoableCommand.ErrorCodes.RequestedDiameterForAtLeastOneDeckTypeDoesNotExist

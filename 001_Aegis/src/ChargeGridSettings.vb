@@ -10,7 +10,7 @@ Imports UUBase
 Public Class ChargeGridSettings
     Implements IBindableObject, IContainListOfColumnSettings
 
-    Public Event PropertyChanged As PropertyChangedEventHandler
+    Public Event PropertyChanged As PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
 
     Public Sub OnPropertyChanged(str As String)
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(str))
@@ -38,7 +38,7 @@ Public Class ChargeGridSettings
 #Region " PI_UNITS "
 
     Public Const PI_UNITS As String = "Units"
-    Private _units As GridUnits = GridUnits.None
+    Private _units As GridUnits = GridUnits.Project
     Public Property Units As GridUnits Implements IContainListOfColumnSettings.Units
         Set(value As GridUnits)
             ' Captured before the assignment so the second event fires only when the mode crosses
@@ -131,7 +131,7 @@ Public Class ChargeGridSettings
 
 #Region "Load"
 
-    Public Sub Load(settings As IBindableObject)
+    Public Sub Load(settings As IBindableObject) Implements IBindableObject.Load
         ' A source that is Nothing or not a ChargeGridSettings is ignored without error and leaves
         ' every value unchanged.
         Dim source = TryCast(settings, ChargeGridSettings)

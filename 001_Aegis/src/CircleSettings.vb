@@ -18,6 +18,17 @@ Partial Public Class CircleSettings
                    ByVal line_style As LineStyle2)
         Me.New(radius, line_style, True)
     End Sub
+    Public Sub New(ByVal radius As Double,
+                   ByVal line_style As LineStyle2,
+                   ByVal enabled As Boolean)
+        Me.Radius = radius
+        Me.LineStyle = line_style
+        Me.Enabled = enabled
+    End Sub
+    ''' <summary>An enabled circle of no radius yet, in a default line style.</summary>
+    Public Sub New()
+        Me.New(0, New LineStyle2, True)
+    End Sub
     Public Property Radius As Double
         Get
             Return _Radius

@@ -85,7 +85,7 @@ Partial Public Class DecimalUnitColumnDisplaySettings : Inherits DecimalColumnDi
         Select Case grid_units
             ' Default follows the project: the metric default when isProjectMetric is True,
             ' the imperial default otherwise.
-            Case AwesomeGridEnumerations.GridUnits.Default
+            Case AwesomeGridEnumerations.GridUnits.Project
                 If isProjectMetric Then
                     ret = default_metric
                     Exit Select
@@ -99,7 +99,7 @@ Partial Public Class DecimalUnitColumnDisplaySettings : Inherits DecimalColumnDi
         End Select
         ' Custom overrides the choice made above, so a custom setting always returns the
         ' stored Unit and ignores both defaults.
-        If grid_units = AwesomeGridEnumerations.GridUnits.Custom Then
+        If grid_units = AwesomeGridEnumerations.GridUnits.ColumnSpecific Then
             Return Unit
         End If
         Return ret

@@ -6,7 +6,7 @@ Imports Aegis.Commands.PrimingPoints
 Public Class DeletePrimingPointCommandErrorMessageFormatter
     Implements UUBase.Commands.IErrorCodeMessageFormatter
 
-    Public ReadOnly Property ErrorCodeType() As Type
+    Public ReadOnly Property ErrorCodeType() As Type Implements UUBase.Commands.IErrorCodeMessageFormatter.ErrorCodeType
         Get
             Return GetType(DeletePrimingPointsCommand.Errors)
         End Get

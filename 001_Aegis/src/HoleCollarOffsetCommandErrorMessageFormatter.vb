@@ -6,7 +6,7 @@ Imports Aegis.Commands.Holes
 Public Class HoleCollarOffsetCommandErrorMessageFormatter
     Implements UUBase.Commands.IErrorCodeMessageFormatter
 
-    Public ReadOnly Property ErrorCodeType() As Type
+    Public ReadOnly Property ErrorCodeType() As Type Implements UUBase.Commands.IErrorCodeMessageFormatter.ErrorCodeType
         Get
             Return GetType(UpdateHoleCollarOffsetCommand.Errors)
         End Get

@@ -11,7 +11,12 @@ Public Interface IContainListOfColumnSettings
   ''' </summary>
   Delegate Sub ColumnSpecificUnitsEnabledChangedEventHandler(ByVal sender As Object)
 
+  Event ColumnSpecificUnitsEnabledChanged As ColumnSpecificUnitsEnabledChangedEventHandler
+
 #End Region
+
+  Property Units As CalteNor.AwesomeGridEnumerations.GridUnits
+  ReadOnly Property ColumnSpecificUnitsEnabled As Boolean
 
 
 End Interface

@@ -8,7 +8,7 @@ Public Class IconMappingSettings
     Private _mappings As List(Of SVGIconMapping)
     Private _default As SVGIconMapping
     Private _empty As SVGIconMapping
-    Public Event PropertyChanged As PropertyChangedEventHandler
+    Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
     Public Event ValuesLoaded(sender As Object, e As EventArgs)
     Public Event IconsUpdated(sender As Object, e As EventArgs)
     Public Property IconMappings As List(Of SVGIconMapping)

@@ -5,7 +5,7 @@ Imports UUBase.Commands
 ''' Compound command with no checks of its own: it can execute or undo exactly when all of its
 ''' sub-commands can.
 ''' </summary>
-Public Class InitializeBlastColorsCommand
+Partial Public Class InitializeBlastColorsCommand
     Inherits AbstractUndoableCompoundCommand
 
     Public Overrides ReadOnly Property CommandName As String

@@ -7,7 +7,7 @@ Public Class PointOverlayDisplaySettings
 
     Public Event PropertyChanged As PropertyChangedEventHandler Implements IBindableObject.PropertyChanged
 
-    Public Sub OnPropertyChanged(propertyStr As String) Implements IBindableObject.OnPropertyChanged
+    Public Sub OnPropertyChanged(propertyStr As String)
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyStr))
     End Sub
 

@@ -51,7 +51,7 @@ Public Class PrimingPointsGridSettings
     ''' </summary>
     Public ReadOnly Property ColumnSpecificUnitsEnabled As Boolean Implements IContainListOfColumnSettings.ColumnSpecificUnitsEnabled
         Get
-            Return (Units = CalteNor.AwesomeGridEnumerations.GridUnits.CustomizeByColumn)
+            Return (Units = CalteNor.AwesomeGridEnumerations.GridUnits.ColumnSpecific)
         End Get
     End Property
 

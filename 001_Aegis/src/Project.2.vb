@@ -13,7 +13,7 @@ Imports Aegis.TriangularMeshBase
 Imports Aegis.Utilities
 Imports Aegis.UtilityWrapper
 Imports Aegis.WireframeBase.IO
-Imports AegisMesh
+Imports Aegis.AegisMesh
 Imports calmeZo.Foundation
 Imports Lansaren.Api.v4_0.Schema.profile
 Imports Lansaren.Api.v4_0.Schema.project
@@ -41,31 +41,7 @@ Partial Public Class Project
     Implements IDisposable
     Implements Aegis.UIInterfaces.IBinaryReportsCollection
 
-    Private wireframesExpanded As Boolean
-    Private volumeMeshesExpanded As Boolean
-    Private outlineMeshesExpanded As Boolean
     Private voidMeshesExpanded As Boolean
-    Private planesExpanded As Boolean
-    Private pointAssetsExpanded As Boolean
-    Private polylinesExpanded As Boolean
-    Private scenarioNodesExpanded As Dictionary(Of String, Boolean)
-    Private wireframesNode As WireframeCollectionNode
-    Private planesNode As PlaneCollectionNode
-    Private pointAssetsNode As PointAssetCollectionNode
-    Private polylinesNode As PolylineCollectionNode
-    Private volumeMeshesNode As MeshCollectionTreeNode
-    Private outlineMeshesNode As MeshCollectionTreeNode
-    Private voidMeshesNode As MeshCollectionTreeNode
-    Private meshGroupsExpanded As Dictionary(Of Tuple(Of MeshType, String), Boolean)
-    Private planeGroupsExpanded As Dictionary(Of String, Boolean)
-    Private pointAssetGroupsExpanded As Dictionary(Of String, Boolean)
-    Private pathGroupsExpanded As Dictionary(Of String, Boolean)
-    Private selectedMeshGroup As Tuple(Of MeshType, String)
-    Private cadEntities As ObservableCollectionWithElementPropertyChanged(Of CADEntity)
-    Private treeRoot As ProjectTreeRoot
-    Private mActiveScenario As Scenario
-    Private mScenarios As ObservableCollectionWithElementPropertyChanged(Of Scenario)
-    Private mComparisons As ObservableCollectionWithElementPropertyChanged(Of Comparison)
 
     Private Sub OnScenariosCollectionChanged(sender As Object, e As Specialized.NotifyCollectionChangedEventArgs)
         If e.OldItems IsNot Nothing Then
@@ -76,8 +52,8 @@ Partial Public Class Project
                 ' AddHandler calls for added scenarios.
                 RemoveHandler removedScenario.RingSets.ElementPropertyChanged, AddressOf OnRingSetElementPropertyChanged
                 RemoveHandler removedScenario.RingSets.CollectionChanged, AddressOf OnRingSetsCollectionChanged
-                If removedScenario Is mActiveScenario Then
-                    For Each remainingScenario As Scenario In mScenarios
+                If removedScenario Is _ActiveScenario Then
+                    For Each remainingScenario As Scenario In _Scenarios
                         ' Skips scenarios listed in OldItems, so the new active scenario is
                         ' never one that is going away in the same change.
                         If Not e.OldItems.Contains(remainingScenario) Then
@@ -93,19 +69,19 @@ Partial Public Class Project
                 removedScenario.Project = Nothing
                 For Each removedRingSet As RingSet In removedScenario.RingSets
                     For Each entity As RingEntity In removedRingSet.RingEntities
-                        ' Undoes the cadEntities.Add done when the scenario was added, so its
+                        ' Undoes the _CADEntities.Add done when the scenario was added, so its
                         ' ring entities leave the CAD entity list.
-                        cadEntities.Remove(entity)
+                        _CADEntities.Remove(entity)
                     Next
 
                     If removedRingSet.ReferenceLine IsNot Nothing Then
-                        RemoveLineFromCadRingSetReferenceLinePaths(Me, removedRingSet.ReferenceLine)
+                        Me.RemoveLineFromCadRingSetReferenceLinePaths(removedRingSet.ReferenceLine)
                     End If
                 Next
 
                 Dim foundNode As ScenarioNode = Nothing
-                If treeRoot IsNot Nothing Then
-                    For Each treeNode As AbstractProjectTreeNode In treeRoot.Children
+                If _ProjectTree IsNot Nothing Then
+                    For Each treeNode As AbstractProjectTreeNode In _ProjectTree.Children
                         Dim candidateNode As ScenarioNode = TryCast(treeNode, ScenarioNode)
                         If candidateNode IsNot Nothing AndAlso candidateNode.Scenario Is removedScenario Then
                             foundNode = candidateNode
@@ -114,22 +90,22 @@ Partial Public Class Project
                     Next
 
                     If foundNode IsNot Nothing Then
-                        treeRoot.remove(foundNode)
+                        _ProjectTree.remove(foundNode)
                     End If
                 End If
 
                 ' Only the first blast on each side decides which scenario a comparison
                 ' belongs to.
-                For Each existingComparison As Comparison In mComparisons
+                For Each existingComparison As Comparison In _Comparisons
                     If existingComparison.LeftBlasts(0).Scenario Is removedScenario Then list.Add(existingComparison)
                     If existingComparison.RightBlasts(0).Scenario Is removedScenario Then list.Add(existingComparison)
                 Next
             Next
 
             ' Stale comparisons are collected first and removed afterwards, because removing
-            ' from mComparisons while enumerating it would throw.
+            ' from _Comparisons while enumerating it would throw.
             For Each staleComparison As Comparison In list
-                mComparisons.Remove(staleComparison)
+                _Comparisons.Remove(staleComparison)
             Next
         End If
 
@@ -140,7 +116,7 @@ Partial Public Class Project
                 AddHandler addedScenario.RingSets.CollectionChanged, AddressOf OnRingSetsCollectionChanged
                 For Each addedRingSet As RingSet In addedScenario.RingSets
                     For Each entity As RingEntity In addedRingSet.RingEntities
-                        cadEntities.Add(entity)
+                        _CADEntities.Add(entity)
                     Next
 
                     If addedRingSet.ReferenceLine IsNot Nothing AndAlso Not Me.ContainsPolyline(addedRingSet.ReferenceLine) Then
@@ -151,10 +127,10 @@ Partial Public Class Project
 
                 ' The tree is rebuilt only if one already exists. With no tree, adding
                 ' scenarios only updates the project's lists.
-                If treeRoot IsNot Nothing Then
-                    treeRoot = Nothing
+                If _ProjectTree IsNot Nothing Then
+                    _ProjectTree = Nothing
                     UpdateRingSetReferenceLinePaths()
-                    RebuildProjectTree()
+                    CreateTreeNodes()
                 End If
             Next
         End If
@@ -168,7 +144,7 @@ Partial Public Class Project
         If e.OldItems IsNot Nothing Then
             For Each item As RingSet In e.OldItems
                 If item.ReferenceLine Is Nothing Then Continue For
-                RemoveLineFromCadRingSetReferenceLinePaths(Me, item.ReferenceLine)
+                Me.RemoveLineFromCadRingSetReferenceLinePaths(item.ReferenceLine)
             Next
         End If
     End Sub
@@ -177,9 +153,9 @@ Partial Public Class Project
         Dim propertyName = e.PropertyName
         ' Only one property name triggers a refresh. Other ring set property changes are
         ' ignored.
-        If propertyName <> Global.k.agb.awqd(28692) Then Return
+        If propertyName <> k.agb.awqd(28692) Then Return
         UpdateRingSetReferenceLinePaths()
-        RebuildProjectTree()
+        CreateTreeNodes()
     End Sub
 
     Private Sub UpdateRingSetReferenceLinePaths()
@@ -207,25 +183,25 @@ Partial Public Class Project
     ''' it. Does nothing when no tree exists.
     ''' </summary>
     Private Sub SaveProjectTreeState()
-        If treeRoot Is Nothing Then Return
-        For Each scenarioTreeNode In treeRoot.Children.OfType(Of ScenarioTreeNode)
-            ' scenarioNodesExpanded must already exist. It is merged, not recreated, so
+        If _ProjectTree Is Nothing Then Return
+        For Each scenarioTreeNode In _ProjectTree.Children.OfType(Of ScenarioTreeNode)
+            ' m_ScenarioVisibility must already exist. It is merged, not recreated, so
             ' scenarios missing from the current tree keep their last recorded state.
-            If scenarioNodesExpanded.ContainsKey(scenarioTreeNode.Id) Then
-                scenarioNodesExpanded(scenarioTreeNode.Id) = scenarioTreeNode.Expanded
+            If m_ScenarioVisibility.ContainsKey(scenarioTreeNode.Id) Then
+                m_ScenarioVisibility(scenarioTreeNode.Id) = scenarioTreeNode.Expanded
             Else
-                scenarioNodesExpanded.Add(scenarioTreeNode.Id, scenarioTreeNode.Expanded)
+                m_ScenarioVisibility.Add(scenarioTreeNode.Id, scenarioTreeNode.Expanded)
             End If
         Next
 
         ' Group dictionaries are recreated on every save, so groups no longer in the tree are
         ' forgotten.
-        meshGroupsExpanded = New Dictionary(Of Tuple(Of MeshType, String), Boolean)()
-        pathGroupsExpanded = New Dictionary(Of String, Boolean)()
-        planeGroupsExpanded = New Dictionary(Of String, Boolean)()
-        pointAssetGroupsExpanded = New Dictionary(Of String, Boolean)()
-        selectedMeshGroup = Nothing
-        For Each item As AbstractProjectTreeNode In treeRoot.FlatChildren()
+        _meshGroupExpandedStates = New Dictionary(Of Tuple(Of MeshType, String), Boolean)()
+        m_PolylineGroupVisibility = New Dictionary(Of String, Boolean)()
+        m_PlaneGroupVisibility = New Dictionary(Of String, Boolean)()
+        m_PointAssetGroupVisibility = New Dictionary(Of String, Boolean)()
+        _selectedMeshGroup = Nothing
+        For Each item As AbstractProjectTreeNode In _ProjectTree.FlatChildren()
             Dim meshGroupNode = TryCast(item, MeshGroupCollectionTreeNode)
             If meshGroupNode IsNot Nothing Then
                 Dim nodeMeshType As MeshType
@@ -242,33 +218,33 @@ Partial Public Class Project
                         nodeMeshType = MeshType.Unspecified
                 End Select
 
-                If meshGroupNode.Selected Then selectedMeshGroup = New Tuple(Of MeshType, String)(nodeMeshType, meshGroupNode.Id)
+                If meshGroupNode.Selected Then _selectedMeshGroup = New Tuple(Of MeshType, String)(nodeMeshType, meshGroupNode.Id)
                 Dim meshGroupKey = New Tuple(Of MeshType, String)(nodeMeshType, DirectCast(item, MeshGroupCollectionTreeNode).Id)
                 ' For a repeated mesh group key, or a repeated path group Id, the first node's
                 ' state is kept.
-                If Not meshGroupsExpanded.ContainsKey(meshGroupKey) Then meshGroupsExpanded.Add(meshGroupKey, DirectCast(item, MeshGroupCollectionTreeNode).Expanded)
+                If Not _meshGroupExpandedStates.ContainsKey(meshGroupKey) Then _meshGroupExpandedStates.Add(meshGroupKey, DirectCast(item, MeshGroupCollectionTreeNode).Expanded)
             End If
 
             Dim pathGroupNode = TryCast(item, PathGroupCollectionTreeNode)
-            If pathGroupNode IsNot Nothing AndAlso pathGroupsExpanded IsNot Nothing AndAlso Not pathGroupsExpanded.ContainsKey(pathGroupNode.Id) Then pathGroupsExpanded.Add(pathGroupNode.Id, DirectCast(item, PathGroupCollectionTreeNode).Expanded)
+            If pathGroupNode IsNot Nothing AndAlso m_PolylineGroupVisibility IsNot Nothing AndAlso Not m_PolylineGroupVisibility.ContainsKey(pathGroupNode.Id) Then m_PolylineGroupVisibility.Add(pathGroupNode.Id, DirectCast(item, PathGroupCollectionTreeNode).Expanded)
             Dim planeGroupNode = TryCast(item, PlaneGroupCollectionTreeNode)
             ' Plane group Ids must be unique in the tree, because Add throws on a repeated
             ' key.
-            If planeGroupNode IsNot Nothing AndAlso planeGroupsExpanded IsNot Nothing Then planeGroupsExpanded.Add(planeGroupNode.Id, DirectCast(item, PlaneGroupCollectionTreeNode).Expanded)
+            If planeGroupNode IsNot Nothing AndAlso m_PlaneGroupVisibility IsNot Nothing Then m_PlaneGroupVisibility.Add(planeGroupNode.Id, DirectCast(item, PlaneGroupCollectionTreeNode).Expanded)
             Dim pointAssetGroupNode = TryCast(item, PointAssetGroupCollectionTreeNode)
             ' The indexer overwrites, so a repeated point asset group Id keeps the last node's
             ' state.
-            If pointAssetGroupNode IsNot Nothing AndAlso pointAssetGroupsExpanded IsNot Nothing Then pointAssetGroupsExpanded(pointAssetGroupNode.Id) = DirectCast(item, PointAssetGroupCollectionTreeNode).Expanded
+            If pointAssetGroupNode IsNot Nothing AndAlso m_PointAssetGroupVisibility IsNot Nothing Then m_PointAssetGroupVisibility(pointAssetGroupNode.Id) = DirectCast(item, PointAssetGroupCollectionTreeNode).Expanded
         Next
 
-        ' The top-level collection nodes must all be set whenever treeRoot is set, since they
+        ' The top-level collection nodes must all be set whenever _ProjectTree is set, since they
         ' are read without null checks.
-        wireframesExpanded = wireframesNode.Expanded
-        volumeMeshesExpanded = volumeMeshesNode.Expanded
-        outlineMeshesExpanded = outlineMeshesNode.Expanded
-        voidMeshesExpanded = voidMeshesNode.Expanded
-        planesExpanded = planesNode.Expanded
-        polylinesExpanded = polylinesNode.Expanded
-        pointAssetsExpanded = pointAssetsNode.Expanded
+        _expandWireframesNode = m_WirefamesNode.Expanded
+        _expandContactsOrStopeShapesNode = m_ContactsAndStopeShapesMeshCollection.Expanded
+        _expandStopeLimitsNode = m_StopesMeshCollection.Expanded
+        voidMeshesExpanded = m_VoidsMeshCollection.Expanded
+        _expandPlanesNode = m_PlaneCollectionNode.Expanded
+        _expandPolylinesNode = m_PolylineCollectionNode.Expanded
+        _expandPointAssetsNode = m_PointAssetCollectionNode.Expanded
     End Sub
 End Class

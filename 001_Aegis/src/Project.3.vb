@@ -48,47 +48,37 @@ Partial Public Class Project
     Private m_PointAssetGroupVisibility As Dictionary(Of String, Boolean)
     Private m_PolylineGroupVisibility As Dictionary(Of String, Boolean)
 
-    Private m_GlobalSettings As GlobalSettings
-    Private m_Polylines As ObservableCollectionWithElementPropertyChanged(Of CADLinearPath)
-    Private m_ProjectTree As ProjectTreeRoot
-    Private m_Mine As Mine
-    Private m_OreType As Rock
-    Private m_HostRock As Rock
-    Private m_Scenarios As ObservableCollectionWithElementPropertyChanged(Of Scenario)
-    Private m_BlockModel As BlockModel
-    Private m_BlockModelEntity As BlockModelEntity
-    Private m_Comparisons As ObservableCollectionWithElementPropertyChanged(Of Comparison)
 
 #End Region
 
 #Region "methods"
 
     ''' <summary>
-    ''' Builds the tree once, while m_ProjectTree is still Nothing; later calls only set the refresh
+    ''' Builds the tree once, while _ProjectTree is still Nothing; later calls only set the refresh
     ''' flags and raise the event. The collection nodes start empty and are filled by the reset
     ''' methods. Top-level order is wireframes, polylines, planes, point assets, mine, ore type,
     ''' host rock, block model, scenarios, then comparisons.
     ''' </summary>
     Private Sub CreateTreeNodes()
         CheckState()
-        If m_ProjectTree Is Nothing Then
-            m_ProjectTree = New ProjectNode(Me)
+        If _ProjectTree Is Nothing Then
+            _ProjectTree = New ProjectNode(Me)
 
             m_MineTreeNode = New GenericProjectTreeNode(Of Mine)(My.Resources.UI_Strings.str_Mine, Me.Mine, False)
             m_OreTypeTreeNode = New GenericProjectTreeNode(Of Rock)(My.Resources.UI_Strings.str_Ore_Type, Me.Ore, False)
             m_HostRockTreeNode = New GenericProjectTreeNode(Of Rock)(My.Resources.UI_Strings.str_Host_Rock, Me.HostRock, False)
 
-            m_WirefamesNode = New WireframeCollectionNode(m_GlobalSettings, True) With {.Expanded = _expandWireframesNode}
-            m_ProjectTree.add(m_WirefamesNode)
+            m_WirefamesNode = New WireframeCollectionNode(_GlobalSettings, True) With {.Expanded = _expandWireframesNode}
+            _ProjectTree.add(m_WirefamesNode)
 
-            m_PolylineCollectionNode = New PolylineCollectionNode(m_GlobalSettings) With {.Expanded = _expandPolylinesNode}
-            m_ProjectTree.add(m_PolylineCollectionNode)
+            m_PolylineCollectionNode = New PolylineCollectionNode(_GlobalSettings) With {.Expanded = _expandPolylinesNode}
+            _ProjectTree.add(m_PolylineCollectionNode)
 
-            m_PlaneCollectionNode = New PlaneCollectionNode(m_GlobalSettings) With {.Expanded = _expandPlanesNode}
-            m_ProjectTree.add(m_PlaneCollectionNode)
+            m_PlaneCollectionNode = New PlaneCollectionNode(_GlobalSettings) With {.Expanded = _expandPlanesNode}
+            _ProjectTree.add(m_PlaneCollectionNode)
 
-            m_PointAssetCollectionNode = New PointAssetCollectionNode(m_GlobalSettings) With {.Expanded = _expandPointAssetsNode}
-            m_ProjectTree.add(m_PointAssetCollectionNode)
+            m_PointAssetCollectionNode = New PointAssetCollectionNode(_GlobalSettings) With {.Expanded = _expandPointAssetsNode}
+            _ProjectTree.add(m_PointAssetCollectionNode)
 
             m_VoidsMeshCollection = New MeshCollectionTreeNode(My.Resources.UI_Strings.str_Voids, MeshCollectionTreeNode.MeshCollectionType.void)
             m_StopesMeshCollection = New MeshCollectionTreeNode(My.Resources.UI_Strings.str_Stope_Limits, MeshCollectionTreeNode.MeshCollectionType.stopeOutline)
@@ -99,27 +89,27 @@ Partial Public Class Project
             m_WirefamesNode.add(m_ContactsAndStopeShapesMeshCollection)
 
             ' Without global settings, empty nodes are hidden.
-            Dim showEmptyTreeNodes As Boolean = (m_GlobalSettings IsNot Nothing AndAlso m_GlobalSettings.Theme.ShowEmptyTreeNodes)
+            Dim showEmptyTreeNodes As Boolean = (_GlobalSettings IsNot Nothing AndAlso _GlobalSettings.Theme.ShowEmptyTreeNodes)
 
             ' The mine, ore type and host rock nodes always exist. They are attached only when
             ' they have a value or the theme asks for empty nodes.
-            If m_Mine IsNot Nothing Or showEmptyTreeNodes Then m_ProjectTree.add(m_MineTreeNode)
-            If m_OreType IsNot Nothing Or showEmptyTreeNodes Then m_ProjectTree.add(m_OreTypeTreeNode)
-            If m_HostRock IsNot Nothing Or showEmptyTreeNodes Then m_ProjectTree.add(m_HostRockTreeNode)
+            If _Mine IsNot Nothing Or showEmptyTreeNodes Then _ProjectTree.add(m_MineTreeNode)
+            If _Ore IsNot Nothing Or showEmptyTreeNodes Then _ProjectTree.add(m_OreTypeTreeNode)
+            If _HostRock IsNot Nothing Or showEmptyTreeNodes Then _ProjectTree.add(m_HostRockTreeNode)
 
-            If m_BlockModel IsNot Nothing Then
-                m_BlockModelNode = New BlockModelNode(m_BlockModel, Me, m_BlockModelEntity)
-                m_ProjectTree.add(m_BlockModelNode)
+            If _BlockModel IsNot Nothing Then
+                m_BlockModelNode = New BlockModelNode(_BlockModel, Me, _blockModelEntity)
+                _ProjectTree.add(m_BlockModelNode)
             End If
 
-            For Each scenario As Scenario In m_Scenarios
+            For Each scenario As Scenario In _Scenarios
                 ' A scenario with no saved entry starts expanded. It starts collapsed only when
                 ' its ID is recorded as False.
-                m_ProjectTree.add(New ScenarioNode(Me.GlobalSettings, scenario) With {.Expanded = Not m_ScenarioVisibility.ContainsKey(scenario.ID) OrElse m_ScenarioVisibility(scenario.ID)})
+                _ProjectTree.add(New ScenarioNode(Me.GlobalSettings, scenario) With {.Expanded = Not m_ScenarioVisibility.ContainsKey(scenario.ID) OrElse m_ScenarioVisibility(scenario.ID)})
             Next
 
-            For Each comparison As Comparison In m_Comparisons
-                m_ProjectTree.add(New ComparisonNode(comparison, m_GlobalSettings))
+            For Each comparison As Comparison In _Comparisons
+                _ProjectTree.add(New ComparisonNode(comparison, _GlobalSettings))
             Next
         End If
 
@@ -222,7 +212,7 @@ Partial Public Class Project
             CreateTreeNodes()
         End If
         Me.m_PolylineCollectionNode.clearChildren()
-        For Each l As CADLinearPath In Me.m_Polylines
+        For Each l As CADLinearPath In Me._CADPaths
             If TypeOf l Is AegisPath Then
                 addReferenceLine(DirectCast(l, AegisPath))
             End If

@@ -63,6 +63,12 @@ Partial Public Class Project
         End If
     End Sub
 
+    ''' <summary>A theme change (empty nodes shown or hidden) rebuilds the tree.</summary>
+    Private Sub ThemeChange(sender As Object, e As PropertyChangedEventArgs)
+        _ProjectTree = Nothing
+        CreateTreeNodes()
+    End Sub
+
     Public Property IsDirty As Boolean
         Get
             Return _isDirty
@@ -120,11 +126,11 @@ Partial Public Class Project
             If _Header Is value Then Exit Property
             ' Detach from the old header first, so its later changes no longer reach this project.
             If _Header IsNot Nothing Then
-                RemoveHandler _Header.PropertyChanged, AddressOf ProjectDetailedInfo_PropertyChanged
+                RemoveHandler _Header.PropertyChanged, AddressOf ProjectPropertyChanged
             End If
             _Header = value
             ' value must not be Nothing, because the handler is attached to it directly.
-            AddHandler _Header.PropertyChanged, AddressOf ProjectDetailedInfo_PropertyChanged
+            AddHandler _Header.PropertyChanged, AddressOf ProjectPropertyChanged
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(NameOf(Header)))
         End Set
     End Property
@@ -278,7 +284,7 @@ Partial Public Class Project
     Public Sub UpdateRingSetReferenceLinePaths(sender As Object, e As NotifyCollectionChangedEventArgs) Handles _CADRingSetReferenceLinePaths.CollectionChanged
         If e.OldItems IsNot Nothing Then
             For Each removedItem As AegisPath In e.OldItems
-                RemoveLineFromCadPaths(removedItem)
+                Me.RemoveLineFromCadPaths(removedItem)
             Next
         End If
         If e.NewItems IsNot Nothing Then
@@ -304,9 +310,9 @@ Partial Public Class Project
 
     Public Property ProjectTree As ProjectTreeRoot
         Get
-            ' The first read builds the tree through OnNewProject. If that leaves the field empty,
+            ' The first read builds the tree through CreateTreeNodes. If that leaves the field empty,
             ' Nothing is returned and the next read tries again.
-            If _ProjectTree Is Nothing Then OnNewProject()
+            If _ProjectTree Is Nothing Then CreateTreeNodes()
             Return _ProjectTree
         End Get
         Set(value As ProjectTreeRoot)

@@ -11,18 +11,13 @@ Partial Public Class Project
     ''' Holds the break meshes of the active scenario's blasts; the ActiveScenario setter adds
     ''' and removes them.
     ''' </summary>
-    Private _blocks As ObservableCollectionWithElementPropertyChanged(Of CADMesh)
 
     ''' <summary>
     ''' Holds the field of the active scenario's active blast.
     ''' </summary>
-    Private _paths As ObservableCollectionWithElementPropertyChanged(Of CADEntity)
 
-    Private _projectTreeRoot As ProjectTree.NodeClass.ProjectTreeRoot
 
-    Private _startingLevel As Scenario
 
-    Private _binaryReportsCollection As ObservableCollection(Of BinaryReport)
 
 
     Public Property Mine As UUBase.Common.Core.Mine
@@ -31,12 +26,12 @@ Partial Public Class Project
         End Get
         Set(value As UUBase.Common.Core.Mine)
             ' Mine is compared by reference, so an equal but distinct instance still clears
-            ' _projectTreeRoot and raises both notifications.
+            ' _ProjectTree and raises both notifications.
             If Me._mine Is value Then Exit Property
             Me._mine = value
 
-            Me._projectTreeRoot = Nothing
-            OnContentChanged()
+            Me._ProjectTree = Nothing
+            CreateTreeNodes()
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("Mine"))
         End Set
     End Property
@@ -47,17 +42,17 @@ Partial Public Class Project
         End Get
         Set(value As UUBase.Common.Core.Rock)
             ' A Nothing value skips the equality test. Clearing Ore therefore always resets
-            ' _projectTreeRoot and raises both notifications, even when it is already Nothing.
+            ' _ProjectTree and raises both notifications, even when it is already Nothing.
             ' Other values are compared with Equals, not by reference as Mine is.
             If value IsNot Nothing Then
                 If value.Equals(Me._ore) Then Return
             End If
 
             Me._ore = value
-            ' Changing the ore clears _projectTreeRoot and calls OnContentChanged before
+            ' Changing the ore clears _ProjectTree and rebuilds it before
             ' PropertyChanged. The diameters and ring parameters below do neither.
-            Me._projectTreeRoot = Nothing
-            OnContentChanged()
+            Me._ProjectTree = Nothing
+            CreateTreeNodes()
 
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("Ore"))
 
@@ -73,8 +68,8 @@ Partial Public Class Project
             If value IsNot Nothing AndAlso value.Equals(Me._hostRock) Then
             Else
                 Me._hostRock = value
-                Me._projectTreeRoot = Nothing
-                OnContentChanged()
+                Me._ProjectTree = Nothing
+                CreateTreeNodes()
                 RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("HostRock"))
             End If
         End Set
@@ -191,56 +186,56 @@ Partial Public Class Project
 
     Public Property ActiveScenario As Scenario
         Get
-            Return Me._startingLevel
+            Return Me._ActiveScenario
         End Get
         Set
             ' Before the new scenario is shown, the old one's ring sets and reference lines
             ' are hidden, and its break meshes, active blast field and evaluation meshes leave
             ' the shared CAD collections. This keeps only one scenario's geometry visible
             ' through this setter.
-            If Me._startingLevel Is Value Then Exit Property
-            If Me._startingLevel IsNot Nothing Then
-                For Each currentRingSet As RingSet In Me._startingLevel.RingSets
+            If Me._ActiveScenario Is Value Then Exit Property
+            If Me._ActiveScenario IsNot Nothing Then
+                For Each currentRingSet As RingSet In Me._ActiveScenario.RingSets
                     currentRingSet.Visible = False
                     currentRingSet.ReferenceLine.Visible = False
                 Next
-                For Each currentBlast As Blast In Me._startingLevel.Blasts
+                For Each currentBlast As Blast In Me._ActiveScenario.Blasts
                     ' Only meshes that the old scenario's blasts point to are removed. A mesh
                     ' shared with the new scenario is added back in the loop below.
-                    If currentBlast.BreakMesh IsNot Nothing Then Me._blocks.Remove(currentBlast.BreakMesh)
+                    If currentBlast.BreakMesh IsNot Nothing Then Me._CADMeshes.Remove(currentBlast.BreakMesh)
                 Next
-                If Me._startingLevel.ActiveBlast IsNot Nothing AndAlso Me._startingLevel.ActiveBlast.Field IsNot Nothing Then
-                    ' Only the active blast's field goes into _paths. Fields of the other
+                If Me._ActiveScenario.ActiveBlast IsNot Nothing AndAlso Me._ActiveScenario.ActiveBlast.Field IsNot Nothing Then
+                    ' Only the active blast's field goes into _CADEntities. Fields of the other
                     ' blasts are never added here.
-                    Me._paths.Remove(Me._startingLevel.ActiveBlast.Field)
+                    Me._CADEntities.Remove(Me._ActiveScenario.ActiveBlast.Field)
                 End If
-                If Me._startingLevel.BlockModelEvaluation IsNot Nothing Then
+                If Me._ActiveScenario.BlockModelEvaluation IsNot Nothing Then
 
-                    Me._startingLevel.BlockModelEvaluation.RemoveMeshesFromCADView()
+                    Me._ActiveScenario.BlockModelEvaluation.RemoveMeshesFromCADView()
                 End If
             End If
 
             ' Assigning Nothing is allowed: the old scenario is hidden and nothing new is
             ' shown.
-            Me._startingLevel = Value
+            Me._ActiveScenario = Value
 
-            If Me._startingLevel IsNot Nothing Then
-                For Each currentRingSet As RingSet In Me._startingLevel.RingSets
+            If Me._ActiveScenario IsNot Nothing Then
+                For Each currentRingSet As RingSet In Me._ActiveScenario.RingSets
                     currentRingSet.Visible = True
                     currentRingSet.ReferenceLine.Visible = True
                 Next
 
-                If Me._startingLevel.BlockModelEvaluation IsNot Nothing Then
-                    Me._startingLevel.BlockModelEvaluation.AddMeshesToCADView()
+                If Me._ActiveScenario.BlockModelEvaluation IsNot Nothing Then
+                    Me._ActiveScenario.BlockModelEvaluation.AddMeshesToCADView()
                 End If
-                For Each currentBlast As Blast In Me._startingLevel.Blasts
+                For Each currentBlast As Blast In Me._ActiveScenario.Blasts
                     ' The Contains check keeps a break mesh from being added twice when it is
-                    ' already in _blocks.
-                    If currentBlast.BreakMesh Is Nothing OrElse Me._blocks.Contains(currentBlast.BreakMesh) Then Continue For
-                    Me._blocks.Add(currentBlast.BreakMesh)
+                    ' already in _CADMeshes.
+                    If currentBlast.BreakMesh Is Nothing OrElse Me._CADMeshes.Contains(currentBlast.BreakMesh) Then Continue For
+                    Me._CADMeshes.Add(currentBlast.BreakMesh)
                 Next
-                If Me._startingLevel.ActiveBlast IsNot Nothing AndAlso Me._startingLevel.ActiveBlast.Field IsNot Nothing Then
-                    Me._paths.Add(Me._startingLevel.ActiveBlast.Field)
+                If Me._ActiveScenario.ActiveBlast IsNot Nothing AndAlso Me._ActiveScenario.ActiveBlast.Field IsNot Nothing Then
+                    Me._CADEntities.Add(Me._ActiveScenario.ActiveBlast.Field)
                 End If
             End If
 
@@ -292,7 +287,7 @@ Partial Public Class Project
     Public ReadOnly Property BinaryReports As ObservableCollection(Of BinaryReport) _
         Implements IBinaryReportsCollection.BinaryReports
         Get
-            Return Me._binaryReportsCollection
+            Return Me._BinaryReports
         End Get
     End Property
 

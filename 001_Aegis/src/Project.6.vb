@@ -35,7 +35,6 @@ Partial Public Class Project
     ''' <summary>
     ''' 项目树
     ''' </summary>
-    Private _nodeTree As ProjectTreeRoot
 
 #Region "自定义监测"
 
@@ -64,11 +63,11 @@ Partial Public Class Project
             If ReferenceEquals(_blockModel, value) Then Return
             _blockModel = value
             ' A new model invalidates the current entity. Clearing it here also removes it
-            ' from _cadEntities before the tree is rebuilt.
+            ' from _CADEntities before the tree is rebuilt.
             BlockModelEntity = Nothing
 
-            _nodeTree = Nothing
-            UpdateTreeView()
+            _ProjectTree = Nothing
+            CreateTreeNodes()
 
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("BlockModel"))
         End Set
@@ -102,11 +101,11 @@ Partial Public Class Project
             If ReferenceEquals(_blockModelDisplayParameters, value) Then Return
             ' Unhook the old parameters before swapping, so a replaced instance no longer
             ' calls back into this project.
-            If Not _blockModelDisplayParameters Is Nothing Then RemoveHandler _blockModelDisplayParameters.PropertyChanged, AddressOf OnBlockModelDisplayParametersCHanged
+            If Not _blockModelDisplayParameters Is Nothing Then RemoveHandler _blockModelDisplayParameters.PropertyChanged, AddressOf ClearBlockModelDisplayOnChange
 
             _blockModelDisplayParameters = value
 
-            If Not _blockModelDisplayParameters Is Nothing Then AddHandler _blockModelDisplayParameters.PropertyChanged, AddressOf OnBlockModelDisplayParametersCHanged
+            If Not _blockModelDisplayParameters Is Nothing Then AddHandler _blockModelDisplayParameters.PropertyChanged, AddressOf ClearBlockModelDisplayOnChange
 
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("BlockModelDisplayParameters"))
         End Set
@@ -122,18 +121,18 @@ Partial Public Class Project
 
             If ReferenceEquals(_blockModelEntity, value) Then Return
             If Not _blockModelEntity Is Nothing Then
-                ' _cadEntities holds at most the current BlockModelEntity. Remove the old one
+                ' _CADEntities holds at most the current BlockModelEntity. Remove the old one
                 ' before adding the new one, or both would stay.
-                _cadEntities.Remove(_blockModelEntity)
+                _CADEntities.Remove(_blockModelEntity)
             End If
             _blockModelEntity = value
 
             If Not _blockModelEntity Is Nothing Then
-                _cadEntities.Add(_blockModelEntity)
+                _CADEntities.Add(_blockModelEntity)
             End If
 
-            _nodeTree = Nothing
-            UpdateTreeView()
+            _ProjectTree = Nothing
+            CreateTreeNodes()
 
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("BlockModelEntity"))
         End Set
@@ -149,11 +148,11 @@ Partial Public Class Project
 
             If ReferenceEquals(_field, value) Then Return
             If Not _field Is Nothing Then
-                _cadEntities.Remove(_field)
+                _CADEntities.Remove(_field)
             End If
             _field = value
             If Not _field Is Nothing Then _
-                _cadEntities.Add(_field)
+                _CADEntities.Add(_field)
 
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("Field"))
         End Set

@@ -26,54 +26,20 @@ Partial Public Class Project
     Private m_IsLegendInitialised As Boolean
     Private m_ProcessesRecalcBeforeReportFlag As Boolean
     Private m_IsReportViewUpdated As Boolean
-    Private m_ScenarioEnableDisableFlags As System.Collections.Generic.Dictionary(Of String, Boolean)
-    Private m_Header As ProjectHeader
-    Private m_Path_N As AegisPath
-    Private m_Path_AC As AegisPath
-    Private m_Path_BC As AegisPath
-    Private m_DrillDirectionType As Project.DrillDirectionType
-    Private m_CustomDrillDirectionAngleValues As UUBase.Common.Core.CustomDrillDirectionAngleValues
     Private m_BlastPatternWasLoaded As Boolean
-    Private m_CADMeshes As ObservableCollectionWithElementPropertyChanged(Of UU_CAD.CADMesh)
-    Private m_CADPlanes As ObservableCollectionWithElementPropertyChanged(Of UU_CAD.CADPlane)
-    Private m_CADPaths As ObservableCollectionWithElementPropertyChanged(Of UU_CAD.CADLinearPath)
-    Private m_PointAssets As ObservableCollectionWithElementPropertyChanged(Of calmeZo.Aegis.UI.Assets.PointAsset)
-    Private m_CADEntities As ObservableCollectionWithElementPropertyChanged(Of UU_CAD.CADEntity)
-    Private m_ProjectTreeRoot As ProjectTree.NodeClass.ProjectTreeRoot
-    Private m_Rock As UUBase.Common.Core.Rock
-    Private m_WastePile As UUBase.Common.Core.Rock
     Private m_MaxBlastDistance As Double
     Private m_MaxCADStopesLayer As Double
-    Private m_StopeLayoutParameters As UUBase.RingGeneration.StopeLayoutParameters
-    Private m_DrillingParameters As UUBase.RingGeneration.DrillingParameters
-    Private m_LoadingParameters As UUBase.RingGeneration.LoadingParameters
-    Private m_PrimingParameters As UUBase.RingGeneration.PrimingParameters
-    Private m_TimingParameters As UUBase.RingGeneration.TimingParameters
-    Private m_SequencingParameters As UUBase.RingGeneration.SequencingParameters
-    Private m_HiddenMesh As AegisMesh
-    Private m_SequentialNamingConvention As UUBase.Common.Names.SequentialNamingConvention
-    Private m_RingNamingConvention As UUBase.Common.Names.RingNamingConvention
-    Private m_BinaryReports As System.Collections.ObjectModel.ObservableCollection(Of BinaryReport)
 
     Private m_LansarenUsername As String
     Private m_LansarenSite As String
     Private m_LansarenProjectUUID As String
     Private m_MineUrl As String
-    Private m_Legend As UUBase.Common.Core.Legend
-    Private m_ScalarFieldEntity As ScalarFieldEntity
 
     ' Comparisons
 
     ' Environmental settings such as the default drill rig and explosive.
-    Private m_DrillRig As UUBase.Common.Core.DrillRig
-    Private m_Explosive As UUBase.Common.Core.Explosive
-    Private m_Primer As UUBase.Common.Core.Primer
-    Private m_Detonator As UUBase.Common.Core.Detonator
 
-    Shared PROJECT_MAJOR_MINOR_VERSION As Int32
-    Private m_AegisVersion As String
 
-    Private ReadOnly m_FileVersionMap As Dictionary(Of Int32, Int32)
 #End Region
 
 #Region "Loading"
@@ -83,21 +49,21 @@ Partial Public Class Project
         Dim index As Integer
 
         Try
-            Dim currentVersion As Integer = DictionaryHelpers.RetrieveValueFromSparseDictionary(Of Integer)(m_FileVersionMap, 1000)
+            Dim currentVersion As Integer = DictionaryHelpers.RetrieveValueFromSparseDictionary(Of Integer)(_MemberVersions, 1000)
             Dim reader As New BinaryReader(input)
             Dim fileVersion As Integer = reader.ReadInt32()
 
             If fileVersion >= 27 Then
-                PROJECT_MAJOR_MINOR_VERSION = reader.ReadInt32()
+                _AegisFileVersion = reader.ReadInt32()
             End If
             If fileVersion >= 29 Then
-                m_AegisVersion = reader.ReadString()
+                _aegisFileVersionString = reader.ReadString()
             End If
             If fileVersion < 7 Then
                 Throw New Exception("")
             End If
 
-            calmeZo.Aegis.Base.Versions.Releases.CheckForFutureReleaseOfAegis(PROJECT_MAJOR_MINOR_VERSION, m_AegisVersion)
+            calmeZo.Aegis.Base.Versions.Releases.CheckForFutureReleaseOfAegis(_AegisFileVersion, _aegisFileVersionString)
             VersionHelpers.CheckVersion(currentVersion, fileVersion, "")
 
             m_BlastPatternWasLoaded = reader.ReadBoolean()
@@ -106,22 +72,22 @@ Partial Public Class Project
             End If
 
             For i As Integer = 1 To reader.ReadInt32()
-                m_CADMeshes.Add(New AegisMesh(input))
+                _CADMeshes.Add(New AegisMesh(input))
             Next
 
             If reader.ReadBoolean() Then
                 Dim deprecatedEntity As New ReferenceLineAndPlaneEntity_DEPRECATED(input)
             End If
 
-            m_Header = New ProjectHeader(input)
+            Header = New ProjectHeader(input)
 
             If reader.ReadBoolean() Then
-                m_Mine = New UUBase.Common.Core.Mine(input)
+                _Mine = New UUBase.Common.Core.Mine(input)
             End If
 
             If fileVersion >= 14 Then
                 If reader.ReadBoolean() Then
-                    m_DrillRig = New UUBase.Common.Core.DrillRig(input)
+                    _Drill = New UUBase.Common.Core.DrillRig(input)
                 End If
             ElseIf reader.ReadBoolean() Then
                 Dim drillRigVersion As Integer = reader.ReadInt32()
@@ -139,19 +105,19 @@ Partial Public Class Project
                 If drillRigVersion >= 2 Then
                     Call New AngularConverter().Read(input)
                 End If
-                m_DrillRig = Nothing
+                _Drill = Nothing
             End If
 
             m_MaxCADStopesLayer = reader.ReadDouble()
 
             If reader.ReadBoolean() Then
-                m_Rock = New UUBase.Common.Core.Rock(input)
+                _Ore = New UUBase.Common.Core.Rock(input)
             End If
             If reader.ReadBoolean() Then
-                m_WastePile = New UUBase.Common.Core.Rock(input)
+                _HostRock = New UUBase.Common.Core.Rock(input)
             End If
             If reader.ReadBoolean() Then
-                m_Explosive = New UUBase.Common.Core.Explosive(input)
+                _Explosive = New UUBase.Common.Core.Explosive(input)
             End If
 
             m_MaxBlastDistance = reader.ReadDouble()
@@ -182,22 +148,22 @@ Partial Public Class Project
             End If
 
             If reader.ReadBoolean() Then
-                m_StopeLayoutParameters = New UUBase.RingGeneration.StopeLayoutParameters(input)
+                _StopeLayoutParameters = New UUBase.RingGeneration.StopeLayoutParameters(input)
             End If
             If reader.ReadBoolean() Then
-                m_DrillingParameters = New UUBase.RingGeneration.DrillingParameters(input)
+                _DrillingParameters = New UUBase.RingGeneration.DrillingParameters(input)
             End If
             If reader.ReadBoolean() Then
-                m_LoadingParameters = New UUBase.RingGeneration.LoadingParameters(input)
+                _LoadingParameters = New UUBase.RingGeneration.LoadingParameters(input)
             End If
             If reader.ReadBoolean() Then
-                m_PrimingParameters = New UUBase.RingGeneration.PrimingParameters(input)
+                _PrimingParameters = New UUBase.RingGeneration.PrimingParameters(input)
             End If
             If reader.ReadBoolean() Then
-                m_TimingParameters = New UUBase.RingGeneration.TimingParameters(input)
+                _TimingParameters = New UUBase.RingGeneration.TimingParameters(input)
             End If
 
-            m_Scenarios.Clear()
+            _Scenarios.Clear()
             For i As Integer = 1 To reader.ReadInt32()
                 Dim loadedScenario As Scenario = Nothing
                 Try
@@ -208,14 +174,14 @@ Partial Public Class Project
                         loadException = ex
                     End If
                 End Try
-                m_Scenarios.Add(loadedScenario)
+                _Scenarios.Add(loadedScenario)
 
                 For Each currentRingSet As RingSet In loadedScenario.RingSets
                     index = reader.ReadInt32()
                     If index = -2 Then
                         currentRingSet.StopeOutline = New AegisMesh(input)
                     ElseIf index <> -1 Then
-                        currentRingSet.StopeOutline = DirectCast(m_CADMeshes(index), AegisMesh)
+                        currentRingSet.StopeOutline = DirectCast(_CADMeshes(index), AegisMesh)
                     End If
                 Next
 
@@ -225,21 +191,21 @@ Partial Public Class Project
                         If index = -2 Then
                             currentBlast.BreakMesh = New AegisMesh(input)
                         ElseIf index <> -1 Then
-                            currentBlast.BreakMesh = DirectCast(m_CADMeshes(index), AegisMesh)
+                            currentBlast.BreakMesh = DirectCast(_CADMeshes(index), AegisMesh)
                         End If
                     Next
                 End If
 
                 If fileVersion >= 20 Then
-                    If m_ScenarioEnableDisableFlags.ContainsKey(loadedScenario.ID) Then
-                        m_ScenarioEnableDisableFlags(loadedScenario.ID) = reader.ReadBoolean()
+                    If m_ScenarioVisibility.ContainsKey(loadedScenario.ID) Then
+                        m_ScenarioVisibility(loadedScenario.ID) = reader.ReadBoolean()
                     Else
-                        m_ScenarioEnableDisableFlags.Add(loadedScenario.ID, reader.ReadBoolean())
+                        m_ScenarioVisibility.Add(loadedScenario.ID, reader.ReadBoolean())
                     End If
                 End If
             Next
 
-            ActiveScenario = m_Scenarios(reader.ReadInt32())
+            ActiveScenario = _Scenarios(reader.ReadInt32())
 
             If reader.ReadBoolean() Then
                 reader.ReadInt32()
@@ -250,7 +216,7 @@ Partial Public Class Project
 
             index = reader.ReadInt32()
             If index >= 0 Then
-                m_HiddenMesh = DirectCast(m_CADMeshes(index), AegisMesh)
+                _DefaultStopeOutline = DirectCast(_CADMeshes(index), AegisMesh)
             End If
 
             Dim pathCount As Integer = reader.ReadInt32()
@@ -258,50 +224,50 @@ Partial Public Class Project
             For i As Integer = 1 To pathCount
                 Dim loadedPath As New AegisPath(input)
                 paths.Add(loadedPath)
-                m_CADPaths.Add(loadedPath)
+                _CADPaths.Add(loadedPath)
             Next
 
             index = reader.ReadInt32()
             If index >= 0 AndAlso index < paths.Count Then
-                m_Path_N = paths(index)
+                _ReferenceLine = paths(index)
             End If
             index = reader.ReadInt32()
             If index >= 0 AndAlso index < paths.Count Then
-                m_Path_AC = paths(index)
+                _TargetLine = paths(index)
             End If
             If fileVersion >= 20 Then
                 index = reader.ReadInt32()
                 If index >= 0 AndAlso index < paths.Count Then
-                    m_Path_BC = paths(index)
+                    _OffsetLine = paths(index)
                 End If
             End If
 
             If fileVersion >= 8 AndAlso reader.ReadBoolean() Then
-                m_SequencingParameters = New UUBase.RingGeneration.SequencingParameters(input)
+                _SequencingParameters = New UUBase.RingGeneration.SequencingParameters(input)
             End If
 
             If fileVersion >= 10 Then
                 index = reader.ReadInt32()
                 If index <> -1 Then
-                    ActiveScenario = m_Scenarios(index)
+                    ActiveScenario = _Scenarios(index)
                 End If
             End If
 
             If fileVersion >= 11 Then
                 If reader.ReadBoolean() Then
-                    m_Primer = New UUBase.Common.Core.Primer(input)
+                    _Primer = New UUBase.Common.Core.Primer(input)
                 End If
                 If reader.ReadBoolean() Then
-                    m_Detonator = New UUBase.Common.Core.Detonator(input)
+                    _Detonator = New UUBase.Common.Core.Detonator(input)
                 End If
             End If
 
             If fileVersion >= 12 Then
                 If reader.ReadBoolean() Then
-                    m_SequentialNamingConvention = New UUBase.Common.Names.SequentialNamingConvention(input)
+                    _HoleNamingConvention = New UUBase.Common.Names.SequentialNamingConvention(input)
                 End If
                 If reader.ReadBoolean() Then
-                    m_RingNamingConvention = New UUBase.Common.Names.RingNamingConvention(New UUBase.Common.Names.SequentialNamingConvention(input))
+                    _RingNamingConvention = New UUBase.Common.Names.RingNamingConvention(New UUBase.Common.Names.SequentialNamingConvention(input))
                 End If
             End If
 
@@ -321,11 +287,11 @@ Partial Public Class Project
             End If
 
             If fileVersion >= 18 Then
-                m_DrillDirectionType = CType(reader.ReadInt32(), Project.DrillDirectionType)
+                _DrillDirection = CType(reader.ReadInt32(), Project.DrillDirectionType)
             End If
 
             If fileVersion >= 19 AndAlso reader.ReadBoolean() Then
-                m_CustomDrillDirectionAngleValues = New UUBase.Common.Core.CustomDrillDirectionAngleValues() With {
+                _CustomDrillDirectionAngle = New UUBase.Common.Core.CustomDrillDirectionAngleValues() With {
                     .StartAngle = reader.ReadDouble(),
                     .UseEndAngle = reader.ReadBoolean(),
                     .EndAngle = reader.ReadDouble()}
@@ -350,25 +316,25 @@ Partial Public Class Project
                     m_MineUrl = reader.ReadString()
                 End If
                 If reader.ReadBoolean() Then
-                    m_BlockModel = New UUBase.Common.Core.BlockModel(input)
+                    _BlockModel = New UUBase.Common.Core.BlockModel(input)
                 End If
                 If reader.ReadBoolean() Then
-                    m_Legend = New UUBase.Common.Core.Legend(input)
+                    _Legend = New UUBase.Common.Core.Legend(input)
                 End If
             End If
 
             If fileVersion >= 21 Then
                 If reader.ReadBoolean() Then
-                    m_BlockModelDisplayParameters = New UUBase.Common.Core.BlockModelDisplayParameters(input)
-                    AddHandler m_BlockModelDisplayParameters.PropertyChanged, AddressOf BlockModelDisplayParameters_PropertyChanged
+                    _blockModelDisplayParameters = New UUBase.Common.Core.BlockModelDisplayParameters(input)
+                    AddHandler _blockModelDisplayParameters.PropertyChanged, AddressOf ClearBlockModelDisplayOnChange
                 End If
                 If reader.ReadBoolean() Then
-                    m_BlockModelEntity = New BlockModelEntity(m_BlockModel, m_Legend, m_BlockModelDisplayParameters.BlockModelField)
-                    m_BlockModelEntity.Read(input)
-                    m_CADEntities.Add(m_BlockModelEntity)
+                    _blockModelEntity = New BlockModelEntity(_BlockModel, _Legend, _blockModelDisplayParameters.BlockModelField)
+                    _blockModelEntity.Read(input)
+                    _CADEntities.Add(_blockModelEntity)
                 End If
                 If reader.ReadBoolean() Then
-                    m_ScalarFieldEntity = New ScalarFieldEntity(input)
+                    _field = New ScalarFieldEntity(input)
                 End If
             End If
 
@@ -380,7 +346,7 @@ Partial Public Class Project
                     If scenarioIndex = -1 Then
                         scenarioIndex = 0
                     End If
-                    Dim comparedScenario As Scenario = m_Scenarios(scenarioIndex)
+                    Dim comparedScenario As Scenario = _Scenarios(scenarioIndex)
                     Dim leftBlastCount As Integer = reader.ReadInt32()
                     Dim blasts As New List(Of Blast)
                     For j As Integer = 1 To leftBlastCount
@@ -392,7 +358,7 @@ Partial Public Class Project
                     If scenarioIndex = -1 Then
                         scenarioIndex = 0
                     End If
-                    comparedScenario = m_Scenarios(scenarioIndex)
+                    comparedScenario = _Scenarios(scenarioIndex)
                     Dim rightBlastCount As Integer = reader.ReadInt32()
                     blasts = New List(Of Blast)
                     For j As Integer = 1 To rightBlastCount
@@ -402,7 +368,7 @@ Partial Public Class Project
 
                     newComparison.Project = Me
                     newComparison.Read(input)
-                    m_Comparisons.Add(newComparison)
+                    _Comparisons.Add(newComparison)
                 Next
             End If
 
@@ -415,21 +381,21 @@ Partial Public Class Project
             End If
 
             If reports IsNot Nothing AndAlso reports.Count > 0 Then
-                m_BinaryReports = BinaryReport.ConvertReportsToBinaryReports(reports)
+                _BinaryReports = BinaryReport.ConvertReportsToBinaryReports(reports)
                 reports.DisposeItemsAndClearList()
             End If
 
             If fileVersion >= 25 Then
                 For i As Integer = 1 To reader.ReadInt32()
-                    m_BinaryReports.Add(New BinaryReport(input))
+                    _BinaryReports.Add(New BinaryReport(input))
                 Next
             End If
 
             If fileVersion >= 26 Then
                 For i As Integer = 1 To reader.ReadInt32()
-                    Dim loadedPlane As AegisPlane = PlaneSerialization.Deserialize(reader.ReadString())
+                    Dim loadedPlane As AegisPlane = DeserializeAegisPlane(reader.ReadString())
                     If loadedPlane IsNot Nothing Then
-                        m_CADPlanes.Add(loadedPlane)
+                        _CADPlanes.Add(loadedPlane)
                     End If
                 Next
             End If
@@ -443,7 +409,7 @@ Partial Public Class Project
                 For i As Integer = 1 To reader.ReadInt32()
                     Dim loadedPointAsset As calmeZo.Aegis.UI.Assets.PointAsset = PointAssetDataPackage.LoadFromDataPackage(JSONHelper.Deserialize(Of PointAssetDataPackage)(reader.ReadString(), Aegis.Serialization.SerializationBinder.SerializationSettings()))
                     If loadedPointAsset IsNot Nothing Then
-                        m_PointAssets.Add(loadedPointAsset)
+                        _PointAssets.Add(loadedPointAsset)
                     End If
                 Next
             End If
@@ -457,7 +423,7 @@ Partial Public Class Project
         Catch ex As Exception
             Throw
         Finally
-            m_ProjectTreeRoot = Nothing
+            _ProjectTree = Nothing
             If Not Scenarios.Contains(ActiveScenario) Then
                 If Scenarios.Count = 0 Then
                     Scenarios.Add(New Scenario(Scenario.DEFAULT_PREFIX))

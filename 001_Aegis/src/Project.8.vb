@@ -14,6 +14,33 @@ Imports UUBase.RingGeneration
 Partial Public Class Project
 
 #Region "Serialization"
+	''' <summary>Nothing to prepare before writing: the fields are written as they stand.</summary>
+	Private Sub awkw()
+	End Sub
+
+	''' <summary>The meshes, paths and planes saved with the project are the project's own kinds.</summary>
+	Private Function awly(mesh As CADMesh) As Boolean
+		Return TypeOf mesh Is AegisMesh
+	End Function
+
+	Private Function awli(path As CADLinearPath) As Boolean
+		Return TypeOf path Is AegisPath
+	End Function
+
+	Private Function awlz(plane As CADPlane) As Boolean
+		Return TypeOf plane Is AegisPlane
+	End Function
+
+	''' <summary>
+	''' The block-model licence option. No licence grants it here (the licence checks stay in
+	''' force), so a loaded project drops its block model and field.
+	''' </summary>
+	Private Shared ReadOnly Property Licensed_Bit_System As Boolean
+		Get
+			Return False
+		End Get
+	End Property
+
 
 	''' <summary>
 	''' The order of writes below is the file layout. Nothing is tagged, so the reader must
@@ -32,7 +59,7 @@ Partial Public Class Project
 		Try
 			' Maps the release to the file-format version. Any lookup failure becomes
 			' VersionToWriteNotSupportedException.
-			versionToWriteInteger = DictionaryHelpers.RetrieveValueFromSparseDictionary(awka, CInt(saveAsReleaseVersion)) '05-11-2013 SAVE AS MAP VERSION TO WRITE
+			versionToWriteInteger = DictionaryHelpers.RetrieveValueFromSparseDictionary(_MemberVersions, CInt(saveAsReleaseVersion)) '05-11-2013 SAVE AS MAP VERSION TO WRITE
 		Catch ex As Exception
 			Throw New VersionToWriteNotSupportedException(Me)
 		End Try
@@ -55,12 +82,12 @@ Partial Public Class Project
 		' The release name string is present only from format version 29 on.
 		If versionToWriteInteger >= 29 Then bw.Write(version_str)
 
-		bw.Write(awii)
+		bw.Write(m_BlastPatternWasLoaded)
 
 		'
 		'WRITE CAD MESHES
 		'
-		Dim meshArray = awil.Where(AddressOf awly).ToArray()
+		Dim meshArray = _CADMeshes.Where(AddressOf awly).ToArray()
 
 		bw.Write(meshArray.Count())
 
@@ -76,57 +103,57 @@ Partial Public Class Project
 		'
 		'WRITE HEADER
 		'
-		awib.writeToStream(outputStream, saveAsReleaseVersion)
+		_Header.writeToStream(outputStream, saveAsReleaseVersion)
 
-		bw.Write(awis IsNot Nothing)
-		If awis IsNot Nothing Then awis.Write(outputStream, saveAsReleaseVersion)
+		bw.Write(_Mine IsNot Nothing)
+		If _Mine IsNot Nothing Then _Mine.Write(outputStream, saveAsReleaseVersion)
 
-		bw.Write(awju IsNot Nothing)
-		If awju IsNot Nothing Then awju.Write(outputStream, saveAsReleaseVersion)
+		bw.Write(_Drill IsNot Nothing)
+		If _Drill IsNot Nothing Then _Drill.Write(outputStream, saveAsReleaseVersion)
 
-		bw.Write(awiw)
+		bw.Write(m_MaxCADStopesLayer)
 
-		bw.Write(awit IsNot Nothing)
-		If awit IsNot Nothing Then awit.Write(outputStream, saveAsReleaseVersion)
+		bw.Write(_Ore IsNot Nothing)
+		If _Ore IsNot Nothing Then _Ore.Write(outputStream, saveAsReleaseVersion)
 
-		bw.Write(awiu IsNot Nothing)
-		If awiu IsNot Nothing Then awiu.Write(outputStream, saveAsReleaseVersion)
+		bw.Write(_HostRock IsNot Nothing)
+		If _HostRock IsNot Nothing Then _HostRock.Write(outputStream, saveAsReleaseVersion)
 
-		bw.Write(awjv IsNot Nothing)
-		If awjv IsNot Nothing Then awjv.Write(outputStream, saveAsReleaseVersion)
+		bw.Write(_Explosive IsNot Nothing)
+		If _Explosive IsNot Nothing Then _Explosive.Write(outputStream, saveAsReleaseVersion)
 
-		bw.Write(awiv)
+		bw.Write(m_MaxBlastDistance)
 		bw.Write(False)
 
 		'
 		'WRITE STOPE LAYOUT PARAMETERS
 		'
-		bw.Write(awix IsNot Nothing)
-		If awix IsNot Nothing Then awix.writeToStream(outputStream, saveAsReleaseVersion)
+		bw.Write(_StopeLayoutParameters IsNot Nothing)
+		If _StopeLayoutParameters IsNot Nothing Then _StopeLayoutParameters.writeToStream(outputStream, saveAsReleaseVersion)
 
-		bw.Write(awiy IsNot Nothing)
-		If awiy IsNot Nothing Then awiy.writeToStream(outputStream, saveAsReleaseVersion)
+		bw.Write(_DrillingParameters IsNot Nothing)
+		If _DrillingParameters IsNot Nothing Then _DrillingParameters.writeToStream(outputStream, saveAsReleaseVersion)
 
-		bw.Write(awiz IsNot Nothing)
-		If awiz IsNot Nothing Then awiz.writeToStream(outputStream, saveAsReleaseVersion)
+		bw.Write(_LoadingParameters IsNot Nothing)
+		If _LoadingParameters IsNot Nothing Then _LoadingParameters.writeToStream(outputStream, saveAsReleaseVersion)
 
-		bw.Write(awja IsNot Nothing)
-		If awja IsNot Nothing Then awja.writeToStream(outputStream, saveAsReleaseVersion)
+		bw.Write(_PrimingParameters IsNot Nothing)
+		If _PrimingParameters IsNot Nothing Then _PrimingParameters.writeToStream(outputStream, saveAsReleaseVersion)
 
-		bw.Write(awjb IsNot Nothing)
-		If awjb IsNot Nothing Then awjb.writeToStream(outputStream, saveAsReleaseVersion)
+		bw.Write(_TimingParameters IsNot Nothing)
+		If _TimingParameters IsNot Nothing Then _TimingParameters.writeToStream(outputStream, saveAsReleaseVersion)
 
 		'
 		'WRITE SCENARIOS
 		'
-		bw.Write(awjf.Count)
+		bw.Write(_Scenarios.Count)
 
-		For Each scenarioItem In awjf
+		For Each scenarioItem In _Scenarios
 			scenarioItem.WriteToStream(outputStream, saveAsReleaseVersion)
 
 			' Outline encoding: -1 means none, and a value of 0 or more is its index in
 			' meshArray. -2 is followed by the mesh written inline. Indices refer to meshArray
-			' as filtered above, not to awil.
+			' as filtered above, not to _CADMeshes.
 			For Each rs As RingSet In scenarioItem.RingSets
 				If rs.StopeOutline Is Nothing Then
 					bw.Write(-1)
@@ -138,9 +165,9 @@ Partial Public Class Project
 				End If
 			Next
 
-			' A scenario without an entry in awhh is written as True.
-			If awhh.ContainsKey(scenarioItem.ID) Then
-				bw.Write(awhh(scenarioItem.ID))
+			' A scenario without an entry in m_ScenarioVisibility is written as True.
+			If m_ScenarioVisibility.ContainsKey(scenarioItem.ID) Then
+				bw.Write(m_ScenarioVisibility(scenarioItem.ID))
 			Else
 				bw.Write(True) 'JUST IN CASE
 			End If
@@ -148,17 +175,17 @@ Partial Public Class Project
 
 		' The active scenario index is written here and again below. It is -1 when there is
 		' none.
-		bw.Write(awjf.IndexOf(ActiveScenario))
+		bw.Write(_Scenarios.IndexOf(ActiveScenario))
 
 		'
 		'WRITE STOPE OUTLINE PLANES
 		'
 		bw.Write(False)
 
-		' Written as -1 when awjd is Nothing or is not among the saved meshes.
-		bw.Write(If(awjd Is Nothing, -1, Array.IndexOf(meshArray, awjd)))
+		' Written as -1 when _DefaultStopeOutline is Nothing or is not among the saved meshes.
+		bw.Write(If(_DefaultStopeOutline Is Nothing, -1, Array.IndexOf(meshArray, _DefaultStopeOutline)))
 
-		Dim basedepthArray = awin.Where(AddressOf awli).ToArray()
+		Dim basedepthArray = _CADPaths.Where(AddressOf awli).ToArray()
 
 		bw.Write(basedepthArray.Count())
 
@@ -169,103 +196,103 @@ Partial Public Class Project
 		'
 		'WRITE BASEDESIGN INFORMATION
 		'
-		bw.Write(If(awic Is Nothing, -1, Array.IndexOf(basedepthArray, awic)))
+		bw.Write(If(_ReferenceLine Is Nothing, -1, Array.IndexOf(basedepthArray, _ReferenceLine)))
 
-		bw.Write(If(awid Is Nothing, -1, Array.IndexOf(basedepthArray, awid)))
+		bw.Write(If(_TargetLine Is Nothing, -1, Array.IndexOf(basedepthArray, _TargetLine)))
 
-		bw.Write(If(awie Is Nothing, -1, Array.IndexOf(basedepthArray, awie)))
+		bw.Write(If(_OffsetLine Is Nothing, -1, Array.IndexOf(basedepthArray, _OffsetLine)))
 
-		bw.Write(awjc IsNot Nothing)
-		If awjc IsNot Nothing Then awjc.writeToStream(outputStream, saveAsReleaseVersion)
+		bw.Write(_SequencingParameters IsNot Nothing)
+		If _SequencingParameters IsNot Nothing Then _SequencingParameters.writeToStream(outputStream, saveAsReleaseVersion)
 
-		bw.Write(awjf.IndexOf(ActiveScenario))
+		bw.Write(_Scenarios.IndexOf(ActiveScenario))
 
 		'
 		'WRITE PRIMER AND DETONATOR
 		'
-		bw.Write(awjw IsNot Nothing)
-		If awjw IsNot Nothing Then awjw.Write(outputStream, saveAsReleaseVersion)
+		bw.Write(_Primer IsNot Nothing)
+		If _Primer IsNot Nothing Then _Primer.Write(outputStream, saveAsReleaseVersion)
 
-		bw.Write(awjx IsNot Nothing)
-		If awjx IsNot Nothing Then awjx.Write(outputStream, saveAsReleaseVersion)
+		bw.Write(_Detonator IsNot Nothing)
+		If _Detonator IsNot Nothing Then _Detonator.Write(outputStream, saveAsReleaseVersion)
 
 		'
 		'WRITE NAMING CONVENTIONS
 		'
-		bw.Write(awjg IsNot Nothing)
-		If awjg IsNot Nothing Then awjg.Write(outputStream, saveAsReleaseVersion)
+		bw.Write(_HoleNamingConvention IsNot Nothing)
+		If _HoleNamingConvention IsNot Nothing Then _HoleNamingConvention.Write(outputStream, saveAsReleaseVersion)
 
-		bw.Write(awjh IsNot Nothing)
-		If awjh IsNot Nothing Then
-			DirectCast(awjh, SequentialNamingConvention).Write(outputStream, saveAsReleaseVersion)
+		bw.Write(_RingNamingConvention IsNot Nothing)
+		If _RingNamingConvention IsNot Nothing Then
+			DirectCast(_RingNamingConvention, SequentialNamingConvention).Write(outputStream, saveAsReleaseVersion)
 		End If
 		' A constant 0 is always written here, and the reader must still consume it.
 		bw.Write(0)
 
-		bw.Write(CInt(awig))
+		bw.Write(CInt(_DrillDirection))
 
-		bw.Write(awih IsNot Nothing)
-		If awih IsNot Nothing Then
-			bw.Write(awih.StartAngle)
-			bw.Write(awih.UseEndAngle)
-			bw.Write(awih.EndAngle)
+		bw.Write(_CustomDrillDirectionAngle IsNot Nothing)
+		If _CustomDrillDirectionAngle IsNot Nothing Then
+			bw.Write(_CustomDrillDirectionAngle.StartAngle)
+			bw.Write(_CustomDrillDirectionAngle.UseEndAngle)
+			bw.Write(_CustomDrillDirectionAngle.EndAngle)
 		End If
 
-		bw.Write(awha)
-		bw.Write(awhb)
-		bw.Write(awhc)
-		bw.Write(awhd)
-		bw.Write(awhg)
+		bw.Write(m_IsViewCentredOverProject)
+		bw.Write(m_IsTimeViewupdated)
+		bw.Write(m_IsLegendInitialised)
+		bw.Write(m_ProcessesRecalcBeforeReportFlag)
+		bw.Write(m_IsReportViewUpdated)
 
-		bw.Write(awjj IsNot Nothing)
-		If awjj IsNot Nothing Then bw.Write(awjj)
+		bw.Write(m_LansarenUsername IsNot Nothing)
+		If m_LansarenUsername IsNot Nothing Then bw.Write(m_LansarenUsername)
 
-		bw.Write(awjk IsNot Nothing)
-		If awjk IsNot Nothing Then bw.Write(awjk)
+		bw.Write(m_LansarenSite IsNot Nothing)
+		If m_LansarenSite IsNot Nothing Then bw.Write(m_LansarenSite)
 
-		bw.Write(awjl IsNot Nothing)
-		If awjl IsNot Nothing Then bw.Write(awjl)
+		bw.Write(m_LansarenProjectUUID IsNot Nothing)
+		If m_LansarenProjectUUID IsNot Nothing Then bw.Write(m_LansarenProjectUUID)
 
-		bw.Write(awjm IsNot Nothing)
-		If awjm IsNot Nothing Then bw.Write(awjm)
+		bw.Write(m_MineUrl IsNot Nothing)
+		If m_MineUrl IsNot Nothing Then bw.Write(m_MineUrl)
 
 		'
 		'WRITE BLOCKMODEL AND DISPLAY PARAMETERS
 		'
-		bw.Write(awjn IsNot Nothing)
-		If awjn IsNot Nothing Then awjn.Write(outputStream, saveAsReleaseVersion)
+		bw.Write(_BlockModel IsNot Nothing)
+		If _BlockModel IsNot Nothing Then _BlockModel.Write(outputStream, saveAsReleaseVersion)
 
-		bw.Write(awjo IsNot Nothing)
-		If awjo IsNot Nothing Then awjo.Write(outputStream, saveAsReleaseVersion)
+		bw.Write(_Legend IsNot Nothing)
+		If _Legend IsNot Nothing Then _Legend.Write(outputStream, saveAsReleaseVersion)
 
-		bw.Write(awjp IsNot Nothing)
-		If awjp IsNot Nothing Then
-			awjp.Write(outputStream, saveAsReleaseVersion)
+		bw.Write(_blockModelDisplayParameters IsNot Nothing)
+		If _blockModelDisplayParameters IsNot Nothing Then
+			_blockModelDisplayParameters.Write(outputStream, saveAsReleaseVersion)
 		End If
 
 		bw.Flush()
 
-		bw.Write(awjq IsNot Nothing)
-		If awjq IsNot Nothing Then awjq.Write(outputStream, saveAsReleaseVersion)
+		bw.Write(_blockModelEntity IsNot Nothing)
+		If _blockModelEntity IsNot Nothing Then _blockModelEntity.Write(outputStream, saveAsReleaseVersion)
 
-		bw.Write(awjr IsNot Nothing)
-		If awjr IsNot Nothing Then awjr.WriteToStream(outputStream, saveAsReleaseVersion)
+		bw.Write(_field IsNot Nothing)
+		If _field IsNot Nothing Then _field.WriteToStream(outputStream, saveAsReleaseVersion)
 
 		'
 		'WRITE COMPARISONS
 		'
-		bw.Write(awjt.Count)
+		bw.Write(_Comparisons.Count)
 
-		For Each comparisonItem In awjt
+		For Each comparisonItem In _Comparisons
 			' LeftBlasts must not be empty. Each blast is indexed within the scenario of
 			' LeftBlasts(0), so a blast from another scenario is written as -1.
-			bw.Write(awjf.IndexOf(comparisonItem.LeftBlasts(0).Scenario))
+			bw.Write(_Scenarios.IndexOf(comparisonItem.LeftBlasts(0).Scenario))
 			bw.Write(comparisonItem.LeftBlasts.Count())
 			For Each leftBlast In comparisonItem.LeftBlasts
 				bw.Write(comparisonItem.LeftBlasts(0).Scenario.Blasts.IndexOf(leftBlast))
 			Next
 
-			bw.Write(awjf.IndexOf(comparisonItem.RightBlasts(0).Scenario))
+			bw.Write(_Scenarios.IndexOf(comparisonItem.RightBlasts(0).Scenario))
 			bw.Write(comparisonItem.RightBlasts.Count())
 			For Each rightBlast In comparisonItem.RightBlasts
 				bw.Write(comparisonItem.RightBlasts(0).Scenario.Blasts.IndexOf(rightBlast))
@@ -282,18 +309,18 @@ Partial Public Class Project
 		bw.Write(displaySettingsJson)
 
 		'05 11 2015
-		bw.Write(awji.Count)
+		bw.Write(_BinaryReports.Count)
 		bw.Flush()
-		For Each report In awji
+		For Each report In _BinaryReports
 			report.Write(outputStream, saveAsReleaseVersion)
 		Next
 
-		Dim planeArray = awim.Where(AddressOf awlz).ToArray()
+		Dim planeArray = _CADPlanes.Where(AddressOf awlz).ToArray()
 
 		bw.Write(planeArray.Count())
 
 		For Each plane In planeArray
-			bw.Write(ad.ey.inr(DirectCast(plane, AegisPlane)))
+			bw.Write(Serialization.AegisPlaneSerialization.SerializeAegisPlane(DirectCast(plane, AegisPlane)))
 		Next
 
 		' This check uses the release number, while the point-asset check below uses the
@@ -446,84 +473,5 @@ finish:
 		Next _s_
 
 	End Sub
-
-#Region "private variables"
-
-	Private awha As Boolean
-	Private awhb As Boolean
-	Private awhc As Boolean
-	Private awhd As Boolean
-	Private awhg As Boolean
-	Private awhh As Dictionary(Of String, Boolean)
-
-	Private awib As ProjectHeader
-
-	Private awic As AegisPath
-	Private awid As AegisPath
-	Private awie As AegisPath
-
-	Private awig As DrillDirectionType
-
-	Private awih As CustomDrillDirectionAngleValues
-
-	Private awii As Boolean
-
-	Private awil As ObservableCollectionWithElementPropertyChanged(Of CADMesh)
-	Private awim As ObservableCollectionWithElementPropertyChanged(Of CADPlane)
-	Private awin As ObservableCollectionWithElementPropertyChanged(Of CADLinearPath)
-
-	Private awis As Mine
-
-	Private awit As Rock
-	Private awiu As Rock
-
-	Private awiv As Double
-	Private awiw As Double
-
-#Region "Parameters classes"
-
-	Private awix As StopeLayoutParameters
-	Private awiy As DrillingParameters
-	Private awiz As LoadingParameters
-	Private awja As PrimingParameters
-	Private awjb As TimingParameters
-	Private awjc As SequencingParameters
-#End Region
-
-	Private awjd As AegisMesh 'Stope outline
-
-	Private awjf As ObservableCollectionWithElementPropertyChanged(Of Scenario)
-
-	Private awjg As SequentialNamingConvention
-	Private awjh As RingNamingConvention
-
-	Private awji As ObservableCollection(Of BinaryReport)
-
-	Private awjj As String
-	Private awjk As String
-	Private awjl As String
-	Private awjm As String
-
-	Private awjn As BlockModel
-	Private awjo As Legend
-	Private awjp As BlockModelDisplayParameters
-	Private awjq As BlockModelEntity
-	Private awjr As ScalarFieldEntity
-
-	Private awjt As ObservableCollectionWithElementPropertyChanged(Of Comparison)
-
-#Region "Assets"
-
-	Private awju As DrillRig
-	Private awjv As Explosive
-	Private awjw As Primer
-	Private awjx As Detonator
-
-#End Region
-
-	'Given the saveAsReleaseVersion, it returns the version that supports that release
-	Private ReadOnly awka As Dictionary(Of Integer, Integer)
-
-#End Region
 
 End Class

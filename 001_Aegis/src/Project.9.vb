@@ -16,7 +16,7 @@ Partial Public Class Project
     ''' In read-only mode the Return leaves the Sub, so the recent documents and the dirty flag
     ''' are left untouched.
     ''' </summary>
-    Public Sub Save(Optional version As calmeZo.Aegis.Base.Version = calmeZo.Aegis.Base.Version.latest)
+    Public Sub Save(Optional version As calmeZo.Aegis.Base.Version = calmeZo.Aegis.Base.Version.MostRecent)
 
         If _globalSettings?.ReadOnlyMode Then
             Return
@@ -112,7 +112,7 @@ Partial Public Class Project
     ''' The extension of fileName is dropped. For "C:\Projects\RingA.xyz", Id becomes "RingA",
     ''' Location becomes "C:\Projects", and the file gets the project extension.
     ''' </summary>
-    Public Sub saveAs(fileName As String, Optional version As calmeZo.Aegis.Base.Version = calmeZo.Aegis.Base.Version.latest)
+    Public Sub saveAs(fileName As String, Optional version As calmeZo.Aegis.Base.Version = calmeZo.Aegis.Base.Version.MostRecent)
         If String.IsNullOrEmpty(fileName) Then Throw New ArgumentNullException("fileName")
 
         Me.Header.Id = System.IO.Path.GetFileNameWithoutExtension(fileName)
@@ -123,6 +123,16 @@ Partial Public Class Project
     End Sub
 
     ' Implement IClonable interface
+    ''' <summary>After a save under a new name: the header's name and place have changed.</summary>
+    Private Sub OnProjectSaved()
+        OnPropertyChanged(HEADER_PROPERTY_IDENTIFIER)
+    End Sub
+
+    ''' <summary>A disposed project is not drawn into the tree again.</summary>
+    Private Sub CheckState()
+        If _disposed Then Throw New ObjectDisposedException(NameOf(Project))
+    End Sub
+
     Public Function Clone() As Project
         ' Deep copy by writing at the latest version and reading back. Loading errors reach
         ' the caller.
@@ -133,7 +143,7 @@ Partial Public Class Project
         Try
             myStream = New MemoryStream
 
-            Me.WriteToStream(myStream, calmeZo.Aegis.Base.Version.latest)
+            Me.WriteToStream(myStream, calmeZo.Aegis.Base.Version.MostRecent)
             myStream.Seek(0, SeekOrigin.Begin)
 
             'Re-create the project from the memory stream

@@ -252,7 +252,6 @@ Partial Public Class Project
     Private _Legend As Legend
 
     Public Const BLOCK_MODEL_DISPLAY_PARAMETERS_PROPERTY_IDENTIFIER = "BlockModelDisplayParameters"
-    Private m_BlockModelDisplayParameters As BlockModelDisplayParameters
 
     Public Const BLOCK_MODEL_ENTITY_PROPERTY_IDENTIFIER = "BlockModelEntity"
 
@@ -287,7 +286,7 @@ Partial Public Class Project
             Next
             If _ProjectTree IsNot Nothing Then
                 _ProjectTree = Nothing
-                CreateComaparionsNodes()
+                CreateTreeNodes()
             End If
         End If
         If e.OldItems IsNot Nothing Then
@@ -334,7 +333,11 @@ Partial Public Class Project
     Private _UniqueFileIdWithinSession As String
 
 
-    Private ReadOnly _MemberVersions As Dictionary(Of Integer, Integer)
+    ''' <summary>
+    ''' The file format written for a release: 27 for release 71 (no release name, Lansaren
+    ''' account or point assets), 31 from release 76 on.
+    ''' </summary>
+    Private ReadOnly _MemberVersions As New Dictionary(Of Integer, Integer) From {{71, 27}, {76, 31}}
 
     Private Const _VersionFromAegis2024 As Integer = 7
 
@@ -355,8 +358,8 @@ Partial Public Class Project
     ''' nodes. Every other item property still marks the project dirty.
     ''' </summary>
     Private Sub CollectionOfMeshesItemChanged(ByVal sender As Object, e As ObservableCollectionWithElementPropertyChanged(Of CADMesh).ElementPropertyChangedEventArgs)
-        If e.PropertyName = CADMesh.LAYER_PROPERTY_IDENTIFIER OrElse e.PropertyName = CADMesh.FILEPATH_PROPERTY_IDENTIFIER OrElse e.PropertyName = CADMesh.IS_SELECTED_PROPERTY_IDENTIFIER OrElse
-            e.PropertyName = CADMesh.MESH_PROPERTY_IDENTIFIER OrElse e.PropertyName = CADMesh.FULLMESHPATH_PROPERTY_IDENTIFIER Then _RequiresCadMeshRefresh = True
+        If e.PropertyName = NameOf(AegisMesh.GroupName) OrElse e.PropertyName = NameOf(AegisMesh.Id) OrElse e.PropertyName = CADMesh.SELECTED_PROPERTY_IDENTIFIER OrElse
+            e.PropertyName = NameOf(AegisMesh.Type) Then _RequiresCadMeshRefresh = True
         SetIsDirty()
     End Sub
 
@@ -374,8 +377,7 @@ Partial Public Class Project
     ''' entity refresh rather than having a flag of their own.
     ''' </summary>
     Private Sub CollectionOfPointAssetsItemChanged(ByVal sender As Object, e As ObservableCollectionWithElementPropertyChanged(Of PointAsset).ElementPropertyChangedEventArgs)
-        If e.PropertyName = PointAsset.SHOW_PROPERTY_IDENTIFIER OrElse
-            e.PropertyName = PointAsset.IS_SELECTED_PROPERTY_IDENTIFIER OrElse e.PropertyName = PointAsset.LAYER_PROPERTY_IDENTIFIER OrElse e.PropertyName = PointAsset.IS_SELECTED_PROPERTY_IDENTIFIER Then _RequiresCADEntitiesRefresh = True
+        If e.PropertyName = NameOf(PointAsset.Visible) OrElse e.PropertyName = NameOf(PointAsset.GroupName) OrElse e.PropertyName = NameOf(PointAsset.Name) Then _RequiresCADEntitiesRefresh = True
         SetIsDirty()
     End Sub
     ''' <summary>
@@ -383,8 +385,8 @@ Partial Public Class Project
     ''' changes mark the project dirty.
     ''' </summary>
     Private Sub CollectionOfPlanesItemChanged(ByVal sender As Object, e As ObservableCollectionWithElementPropertyChanged(Of CADPlane).ElementPropertyChangedEventArgs)
-        If e.PropertyName = CADPlane.LAYER_PROPERTY_IDENTIFIER OrElse e.PropertyName = CADPlane.IS_SELECTED_PROPERTY_IDENTIFIER OrElse
-            e.PropertyName = CADPlane.LAYER_PROPERTY_IDENTIFIER OrElse e.PropertyName = CADPlane.FULLPLANE_PATH_PROPERTY_IDENTIFIER Then _RequiresCadPlaneRefresh = True
+        If e.PropertyName = NameOf(AegisPlane.GroupName) OrElse e.PropertyName = CADPlane.PI_SELECTED OrElse
+            e.PropertyName = NameOf(AegisPlane.Id) Then _RequiresCadPlaneRefresh = True
         SetIsDirty()
     End Sub
 
@@ -399,8 +401,8 @@ Partial Public Class Project
     ''' changes mark the project dirty.
     ''' </summary>
     Private Sub CollectionOfPathsItemChanged(ByVal sender As Object, e As ObservableCollectionWithElementPropertyChanged(Of CADLinearPath).ElementPropertyChangedEventArgs)
-        If e.PropertyName = CADLinearPath.FULLSHAPEFILE_PATH_PROPERTY_IDENTIFIER OrElse
-            e.PropertyName = CADLinearPath.IS_SELECTED_PROPERTY_IDENTIFIER OrElse e.PropertyName = CADLinearPath.LAYER_PROPERTY_IDENTIFIER OrElse e.PropertyName = CADLinearPath.SHOW_PROPERTY_IDENTIFIER Then _RequiresCadPathRefresh = True
+        If e.PropertyName = NameOf(AegisPath.GroupName) OrElse
+            e.PropertyName = CADLinearPath.SELECTED_PROPERTY_IDENTIFIER OrElse e.PropertyName = NameOf(AegisPath.Id) OrElse e.PropertyName = CADLinearPath.VISIBLE_PROPERTY_IDENTIFIER Then _RequiresCadPathRefresh = True
         SetIsDirty()
     End Sub
 
@@ -414,22 +416,22 @@ Partial Public Class Project
     ''' </summary>
     Public Sub applicationIdle(sender As Object, e As EventArgs)
         If _RequiresCadMeshRefresh Then
-            UpdateCADMeshNodes()
+            resetMeshes()
             _RequiresCadMeshRefresh = False
         End If
 
         If _RequiresCadPlaneRefresh Then
-            UpdateCADPlaneNodes()
+            resetPlanes()
             _RequiresCadPlaneRefresh = False
         End If
 
         If _RequiresCadPathRefresh Then
-            UpdatePathNodes()
+            resetReferenceLines()
             _RequiresCadPathRefresh = False
         End If
 
         If _RequiresCADEntitiesRefresh Then
-            UpdateCADEntitiesNodes()
+            resetPointAssets()
             _RequiresCADEntitiesRefresh = False
         End If
 
@@ -446,5 +448,59 @@ Partial Public Class Project
             Next
         Next
     End Sub
+
+#Region " Constructors "
+
+    ''' <summary>
+    ''' A new project: a new header, its collections empty, and one scenario, the active one.
+    ''' </summary>
+    Public Sub New()
+        InitializeCollections()
+        Header = New ProjectHeader()
+        _Scenarios.Add(New Scenario(Scenario.DEFAULT_PREFIX))
+        ActiveScenario = _Scenarios(0)
+        ResetIsDirty()
+    End Sub
+
+    ''' <summary>
+    ''' Reads a project written by WriteToStream.
+    ''' </summary>
+    Public Sub New(input As IO.Stream)
+        InitializeCollections()
+        ReadProject(input)
+        ResetIsDirty()
+    End Sub
+
+    ''' <summary>
+    ''' The collections with their change handlers, and the saved tree states empty.
+    ''' </summary>
+    Private Sub InitializeCollections()
+        _Scenarios = New ObservableCollectionWithElementPropertyChanged(Of Scenario)
+        AddHandler _Scenarios.CollectionChanged, AddressOf OnScenariosCollectionChanged
+        _Comparisons = New ObservableCollectionWithElementPropertyChanged(Of Comparison)
+        AddHandler _Comparisons.CollectionChanged, AddressOf ComparisonsRemoveHandler
+        _CADMeshes = New ObservableCollectionWithElementPropertyChanged(Of CADMesh)
+        AddHandler _CADMeshes.CollectionChanged, AddressOf CollectionOfMeshesChanged
+        AddHandler _CADMeshes.ElementPropertyChanged, AddressOf CollectionOfMeshesItemChanged
+        _CADPlanes = New ObservableCollectionWithElementPropertyChanged(Of CADPlane)
+        AddHandler _CADPlanes.CollectionChanged, AddressOf CollectionOfPlanesChanged
+        AddHandler _CADPlanes.ElementPropertyChanged, AddressOf CollectionOfPlanesItemChanged
+        _CADPaths = New ObservableCollectionWithElementPropertyChanged(Of CADLinearPath)
+        AddHandler _CADPaths.CollectionChanged, AddressOf CollectionOfPathsChanged
+        AddHandler _CADPaths.ElementPropertyChanged, AddressOf CollectionOfPathsItemChanged
+        _PointAssets = New ObservableCollectionWithElementPropertyChanged(Of PointAsset)
+        AddHandler _PointAssets.CollectionChanged, AddressOf CollectionOfPointAssetsChanged
+        AddHandler _PointAssets.ElementPropertyChanged, AddressOf CollectionOfPointAssetsItemChanged
+        _CADRingSetReferenceLinePaths = New ObservableCollectionWithElementPropertyChanged(Of CADLinearPath)
+        _CADEntities = New ObservableCollectionWithElementPropertyChanged(Of CADEntity)
+        _BinaryReports = New ObservableCollection(Of BinaryReport)
+        m_ScenarioVisibility = New Dictionary(Of String, Boolean)
+        m_PlaneGroupVisibility = New Dictionary(Of String, Boolean)
+        m_PointAssetGroupVisibility = New Dictionary(Of String, Boolean)
+        m_PolylineGroupVisibility = New Dictionary(Of String, Boolean)
+        _meshGroupExpandedStates = New Dictionary(Of Tuple(Of AegisMesh.MeshType, String), Boolean)
+    End Sub
+
+#End Region
 
 End Class

@@ -78,4 +78,123 @@ Public NotInheritable Class ProjectConstants
         If Not File.Exists(DefaultDatabasePath) Then UUBase.Common.files.Paths.CopyDirectory(InstalledSampleFolder, DefaultRootFolder, False)
     End Sub
 
+
+    ' What the project, its settings and their backup read and write (issue 33): extensions, the
+    ' data root's folders and the user's settings files.
+
+    Public Const ProjectFileExtension As String = ".aegisp"
+    Public Const ReportBinaryExtension As String = ".aegisr"
+    Public Const SlotPatternExtension As String = ".aegisslot"
+    Public Const MineFileExtension As String = ".aegismine"
+    Public Const SupplierFileExtension As String = ".aegissupplier"
+    Public Const DrillFileExtension As String = ".aegisdrill"
+    Public Const ExplosiveFileExtension As String = ".aegisexplosive"
+    Public Const RockFileExtension As String = ".aegisrock"
+    Public Const PrimerFileExtension As String = ".aegisprimer"
+    Public Const DetonatorFileExtension As String = ".aegisdetonator"
+    Public Const ClientServerLicenseSettingsExtension As String = ".aegislicsettings"
+    Public Const SupportEmailAddress As String = "support@calmezo.com"
+
+    Public Shared ReadOnly Property DefaultProjectFolderPath As String
+        Get
+            Return Path.Combine(DefaultRootFolder, "Projects")
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property DefaultWireFrameFolderPath As String
+        Get
+            Return Path.Combine(DefaultRootFolder, "Wireframes")
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property DefaultDesignerBreakFolderPath As String
+        Get
+            Return Path.Combine(DefaultRootFolder, "Break")
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property DefaultCreateRingsetFolderPath As String
+        Get
+            Return Path.Combine(DefaultRootFolder, "RingsetTemplates")
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property CostModelsPath As String
+        Get
+            Return Path.Combine(DefaultRootFolder, "CostModels")
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property SlotPatternPath As String
+        Get
+            Return Path.Combine(DefaultRootFolder, "SlotPatterns")
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property ReportPath As String
+        Get
+            Return Path.Combine(DefaultRootFolder, "Reports")
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property ProjectReportPath As String
+        Get
+            Return Path.Combine(ReportPath, "Project")
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property ScenarioReportPath As String
+        Get
+            Return Path.Combine(ReportPath, "Scenario")
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property RingsetReportPath As String
+        Get
+            Return Path.Combine(ReportPath, "Ringset")
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property BlastReportPath As String
+        Get
+            Return Path.Combine(ReportPath, "Blast")
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property LocalUserSettingsFile As String
+        Get
+            Return Path.Combine(RoamingCalmeZoAegisFolderPath, "UserSettings.ars")
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property LocalMachineSettingsFile As String
+        Get
+            Return Path.Combine(RoamingCalmeZoAegisFolderPath, "MachineSettings.ars")
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property LocalMRUFile As String
+        Get
+            Return Path.Combine(RoamingCalmeZoAegisFolderPath, "RecentProjects.mru")
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property LocalMRUCacheFile As String
+        Get
+            Return Path.Combine(RoamingCalmeZoAegisFolderPath, "RecentProjects.cache")
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property DockWindowsLayoutFile As String
+        Get
+            Return Path.Combine(RoamingCalmeZoAegisFolderPath, "DockLayout.xml")
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property ClientServerLicenseSettingsDefaultPath As String
+        Get
+            Return Path.Combine(RoamingCalmeZoAegisFolderPath, "LicenseSettings")
+        End Get
+    End Property
+
 End Class

@@ -13,6 +13,25 @@ Partial Public Class ProjectHeader : Implements ICloneable
 	''' </summary>
 	Private Const CLASS_VER As Int32 = 2
 
+	''' <summary>A new project's header: no name or place yet, created and modified now by the current user.</summary>
+	Public Sub New()
+		_id = String.Empty
+		_description = String.Empty
+		_location = String.Empty
+		_createdBy = Environment.UserName
+		_keywords = String.Empty
+		_createDate = Date.Now
+		_lastModifiedDate = Date.Now
+	End Sub
+
+	''' <summary>Reads a header written by writeToStream.</summary>
+	Public Sub New(inputStream As Stream)
+		readFromStream(inputStream)
+	End Sub
+
+	''' <summary>The dates are written as round-trip text.</summary>
+	Private Const DateTimeSaveFormat As String = "o"
+
 	Public Const ID_PROPERTY_IDENTIFIER As String = "Id"
 	Private _id As String
 	Public Property Id As String
@@ -141,7 +160,7 @@ Partial Public Class ProjectHeader : Implements ICloneable
 	''' </summary>
 	Public Function Clone() As ProjectHeader
 		Dim m As New MemoryStream()
-		writeToStream(m, Version.v10_01_00)
+		writeToStream(m, calmeZo.Aegis.Base.Version.MostRecent)
 
 		m.Seek(0, SeekOrigin.Begin)
 		Return New ProjectHeader(m)
@@ -166,7 +185,7 @@ Partial Public Class ProjectHeader : Implements ICloneable
 			Me._location = rdr.ReadString()
 			Me._createdBy = rdr.ReadString()
 
-			Const F = BinarySerialization.DateTimeSaveFormat
+			Const F = DateTimeSaveFormat
 			Dim str As String = rdr.ReadString()
 			Dim tmpDate As Date
 			Try
@@ -207,7 +226,7 @@ Partial Public Class ProjectHeader : Implements ICloneable
 		wrtr.Write(_location)
 		wrtr.Write(_createdBy)
 
-		Const F = BinarySerialization.DateTimeSaveFormat
+		Const F = DateTimeSaveFormat
 		' Dates are stored as invariant-culture UTC text so a file reads the same on any machine
 		' or in any time zone. readFromStream turns them back into local time.
 		wrtr.Write(_createDate.ToUniversalTime.ToString(F, CultureInfo.InvariantCulture))

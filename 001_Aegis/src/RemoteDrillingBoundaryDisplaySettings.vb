@@ -105,7 +105,7 @@ Partial Public Class RemoteDrillingBoundaryDisplaySettings
     ''' Fields are written directly, so only ValuesLoaded is raised and PropertyChanged is not. If
     ''' item is Nothing or another type, nothing changes.
     ''' </summary>
-    Public Sub Load(item As IBindableObject)
+    Public Sub Load(item As IBindableObject) Implements IBindableObject.Load
         Dim val As RemoteDrillingBoundaryDisplaySettings = TryCast(item, RemoteDrillingBoundaryDisplaySettings)
         If val Is Nothing Then
             Exit Sub

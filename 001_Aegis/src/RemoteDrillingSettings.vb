@@ -62,7 +62,7 @@ Public Class RemoteDrillingSettings
 
     Public Event ValuesLoaded(sender As Object, e As EventArgs)
 
-    Public Sub Load(item As IBindableObject)
+    Public Sub Load(item As IBindableObject) Implements IBindableObject.Load
         Dim source = TryCast(item, RemoteDrillingSettings)
         ' Any other type leaves the values unchanged and raises no ValuesLoaded.
         If source Is Nothing Then Return

@@ -1686,3 +1686,26 @@ Public Class RingEntity
 #End Region
 
 End Class
+
+''' <summary>
+''' A slot pattern asks for hole diameters that the ring set's drill rig cannot drill.
+''' </summary>
+Public Class DrillRigMissingHoleDiametersException
+    Inherits Exception
+
+    Public Sub New(message As String, drill As DrillRig, slotPattern As SlotPattern)
+        MyBase.New(message)
+        Me.Drill = drill
+        Me.SlotPattern = slotPattern
+    End Sub
+
+    Public ReadOnly Property Drill As DrillRig
+    Public ReadOnly Property SlotPattern As SlotPattern
+
+    ''' <summary>The pattern's diameters that the rig lacks.</summary>
+    Public ReadOnly Property MissingDiameters As List(Of Double)
+        Get
+            Return Drill.WhichSlotDiametersAreMissing(SlotPattern)
+        End Get
+    End Property
+End Class

@@ -220,7 +220,7 @@ Public Class RingMarkersDisplaySettings
   ''' Items of any other type are ignored without error. Each value is assigned through its
   ''' setter, so listeners are notified according to that setter's own comparison.
   ''' </summary>
-  Public Sub Load(ByVal item As IBindableObject)
+  Public Sub Load(ByVal item As IBindableObject) Implements IBindableObject.Load
     Dim msd As RingMarkersDisplaySettings = TryCast(item, RingMarkersDisplaySettings)
 
     If Not msd Is Nothing Then

@@ -25,7 +25,7 @@ Public Class RingOutlineOverlayDisplaySettings
     ''' <summary>
     ''' Public so that bound code can raise a change notification by property name.
     ''' </summary>
-    Public Sub OnPropertyChanged(property_str As String) Implements IBindableObject.OnPropertyChanged
+    Public Sub OnPropertyChanged(property_str As String)
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(property_str))
     End Sub
 
@@ -273,7 +273,7 @@ Public Class RingOutlineOverlayDisplaySettings
         Return True
     End Function
 
-    Public Sub Load(settings As IBindableObject)
+    Public Sub Load(settings As IBindableObject) Implements IBindableObject.Load
         Dim other = TryCast(settings, RingOutlineOverlayDisplaySettings)
         ' Nothing, or any other IBindableObject type, is ignored without error and leaves every
         ' value untouched.

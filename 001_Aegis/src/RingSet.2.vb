@@ -23,15 +23,11 @@ Partial Public Class RingSet
     ''' <summary>
     ''' Keeps track whether the gen data has been added (i.e. query run)
     ''' </summary>
-    Private _surveyedHoleInformation As List(Of SurveyedHoleData)
 
     ''' <summary>
     ''' Drill on which the ring set is being drilled
     ''' </summary>
-    Private _drill As DrillRig
 
-    Private _holeNamingConvention As SequentialNamingConvention
-    Private _useManualCollarToeSpacing As Boolean
     Private _massByExplosive As Dictionary(Of Explosive, Double)
     Private _countByPrimer As Dictionary(Of Primer, Integer)
     Private _countByDetonator As Dictionary(Of Detonator, Integer)
@@ -40,7 +36,6 @@ Partial Public Class RingSet
     ''' <summary>
     ''' Collection of RingEntities (Rings + holes)
     ''' </summary>
-    Private _ringEntityCollection As ObservableCollectionWithElementPropertyChanged(Of RingEntity)
 
 #End Region
 
@@ -74,7 +69,7 @@ Partial Public Class RingSet
                 _referenceLine = value
                 ' first update parameters along path
                 Dim paramAlongPath As Double
-                For Each re In _ringEntityCollection
+                For Each re In _ringEntities
                     If re Is Nothing OrElse re.Ring Is Nothing OrElse re.Ring.plane Is Nothing Then
                         Continue For
                     End If
@@ -90,7 +85,7 @@ Partial Public Class RingSet
                 ' ring has its new value.
                 _parametersInitialized = False
                 ' then update the ReferenceLineParameters
-                For Each re In _ringEntityCollection
+                For Each re In _ringEntities
                     If re IsNot Nothing AndAlso re.Ring IsNot Nothing Then
                         re.ReferenceLineParameter = _referenceLine.intersectionParameter(re.Ring.plane)
                         re.notifyGeometryChange()
@@ -110,7 +105,7 @@ Partial Public Class RingSet
 
     Public ReadOnly Property Drill As DrillRig
         Get
-            Return _drill
+            Return _drillRig
         End Get
     End Property
 
@@ -203,11 +198,11 @@ Partial Public Class RingSet
     ''' </summary>
     Public Property SurveyedHoleInformation As List(Of SurveyedHoleData)
         Get
-            Return _surveyedHoleInformation
+            Return _surveyedHoleData
         End Get
         Set(value As List(Of SurveyedHoleData))
             If value IsNot Nothing Then
-                _surveyedHoleInformation = value
+                _surveyedHoleData = value
             End If
         End Set
     End Property
@@ -241,11 +236,11 @@ Partial Public Class RingSet
 
     Public Property HoleNamingConvention As SequentialNamingConvention
         Get
-            Return _holeNamingConvention
+            Return _holeNamingConventions
         End Get
         Set(value As SequentialNamingConvention)
-            If _holeNamingConvention IsNot value Then
-                _holeNamingConvention = value
+            If _holeNamingConventions IsNot value Then
+                _holeNamingConventions = value
                 RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(NameOf(HoleNamingConvention)))
             End If
         End Set
@@ -254,7 +249,7 @@ Partial Public Class RingSet
     'Manual Toe/Collar spacing properties for Precondition Drills #86674
     Public ReadOnly Property UseManualToeAndCollarSpacing As Boolean
         Get
-            Return _useManualCollarToeSpacing
+            Return _manualToeAndCollarSpacing
         End Get
     End Property
 
@@ -315,7 +310,7 @@ Partial Public Class RingSet
         Get
             If _massByExplosive Is Nothing Then
                 _massByExplosive = New Dictionary(Of Explosive, Double)
-                For Each entity In Me._ringEntityCollection
+                For Each entity As RingEntity In Me._ringEntities
                     For Each explosiveAndMass In entity.MassByExplosive
                         If Not _massByExplosive.ContainsKey(explosiveAndMass.Key) Then
                             _massByExplosive.Add(explosiveAndMass.Key, explosiveAndMass.Value)
@@ -337,7 +332,7 @@ Partial Public Class RingSet
         Get
             If _countByPrimer Is Nothing Then
                 _countByPrimer = New Dictionary(Of Primer, Integer)
-                For Each entity In Me._ringEntityCollection
+                For Each entity As RingEntity In Me._ringEntities
                     For Each primerAndCount In entity.CountByPrimer
                         If Not _countByPrimer.ContainsKey(primerAndCount.Key) Then
                             _countByPrimer.Add(primerAndCount.Key, primerAndCount.Value)
@@ -359,7 +354,7 @@ Partial Public Class RingSet
         Get
             If _countByDetonator Is Nothing Then
                 _countByDetonator = New Dictionary(Of Detonator, Integer)
-                For Each entity In Me._ringEntityCollection
+                For Each entity As RingEntity In Me._ringEntities
                     For Each detonatorandCount In entity.CountByDetonator
                         If Not _countByDetonator.ContainsKey(detonatorandCount.Key) Then
                             _countByDetonator.Add(detonatorandCount.Key, detonatorandCount.Value)
@@ -382,7 +377,7 @@ Partial Public Class RingSet
     Public ReadOnly Property CountByDetonatorAndLegLength As Dictionary(Of Tuple(Of Detonator, Double), Integer)
         Get
             _countByDetonatorAndLegLength = New Dictionary(Of Tuple(Of Detonator, Double), Integer)
-            For Each entity In Me._ringEntityCollection
+            For Each entity As RingEntity In Me._ringEntities
                 For Each details In entity.CountByDetonatorAndLegLength
                     If Not _countByDetonatorAndLegLength.ContainsKey(details.Key) Then
                         _countByDetonatorAndLegLength.Add(details.Key, details.Value)

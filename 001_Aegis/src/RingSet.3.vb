@@ -16,7 +16,6 @@ Partial Public Class RingSet
     Private _countByDetonatorAndDelay As Dictionary(Of Tuple(Of Detonator, Double), Integer) ' Internal variable to keep track of all the detonators
     Private _countByDetonatorLegLengthAndDelay As Dictionary(Of Tuple(Of Detonator, Double, Double), Integer) ' Internal variable to keep track of all the detonators with a specific timeDelay and leglength
 
-    Private _ringEntitiesInternal As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of RingEntity) ' Internal variable for quick access to the ring entities
 
 #End Region
 
@@ -36,7 +35,7 @@ Partial Public Class RingSet
             ' result. A dictionary returned earlier does not change when rings change later.
             _countByDetonatorAndDelay = New Dictionary(Of Tuple(Of Detonator, Double), Integer)
 
-            For Each cur_entity As RingEntity In Me._ringEntitiesInternal
+            For Each cur_entity As RingEntity In Me._ringEntities
                 ' Counts merge only when keys are equal, and Tuple compares them item by item.
                 ' For example, ring A with (D, 25) -> 4 and ring B with (D, 25) -> 2 give (D,
                 ' 25) -> 6. A different delay stays a separate entry.
@@ -62,7 +61,7 @@ Partial Public Class RingSet
             ' key here is detonator, leg length, then delay.
             _countByDetonatorLegLengthAndDelay = New Dictionary(Of Tuple(Of Detonator, Double, Double), Integer)
 
-            For Each cur_entity As RingEntity In Me._ringEntitiesInternal
+            For Each cur_entity As RingEntity In Me._ringEntities
                 For Each cur_pair As KeyValuePair(Of Tuple(Of Detonator, Double, Double), Integer) In cur_entity.CountByDetonatorLegLengthAndDelay
                     If Not _countByDetonatorLegLengthAndDelay.ContainsKey(cur_pair.Key) Then
                         _countByDetonatorLegLengthAndDelay.Add(cur_pair.Key, cur_pair.Value)
@@ -82,7 +81,7 @@ Partial Public Class RingSet
     Public ReadOnly Property TotalChargeLength As Double
         Get
             Dim toReturn As Double = 0
-            For Each cur_entity As RingEntity In Me._ringEntitiesInternal
+            For Each cur_entity As RingEntity In Me._ringEntities
 
                 ' Entities with no Ring add nothing, so an empty set or a set of ringless
                 ' entities totals 0. The same rule holds for every sum below.
@@ -104,7 +103,7 @@ Partial Public Class RingSet
         Get
             Dim toReturn As Integer = 0
 
-            For Each cur_entity As RingEntity In Me._ringEntitiesInternal
+            For Each cur_entity As RingEntity In Me._ringEntities
 
                 If cur_entity.Ring IsNot Nothing Then
                     toReturn += cur_entity.Ring.GetChargeCount
@@ -123,7 +122,7 @@ Partial Public Class RingSet
         Get
             Dim toReturn As Integer = 0
 
-            For Each cur_entity As RingEntity In Me._ringEntitiesInternal
+            For Each cur_entity As RingEntity In Me._ringEntities
 
                 If cur_entity.Ring IsNot Nothing Then
                     toReturn += cur_entity.Ring.PivotPoints.Count
@@ -144,7 +143,7 @@ Partial Public Class RingSet
         Get
             Dim toReturn As Integer = 0
 
-            For Each cur_entity As RingEntity In Me._ringEntitiesInternal
+            For Each cur_entity As RingEntity In Me._ringEntities
 
                 If cur_entity.Ring IsNot Nothing Then
                     toReturn += cur_entity.Ring.GetSurveyedHoleCount
@@ -169,9 +168,9 @@ Partial Public Class RingSet
 
             ' Only this total checks for a missing collection and returns 0. The other totals
             ' loop over it directly.
-            If Me._ringEntitiesInternal IsNot Nothing Then
+            If Me._ringEntities IsNot Nothing Then
 
-                For Each cur_entity As RingEntity In Me._ringEntitiesInternal
+                For Each cur_entity As RingEntity In Me._ringEntities
 
                     If cur_entity.Ring IsNot Nothing Then
                         toReturn += cur_entity.Ring.UnDrilledHoles.Count
@@ -197,7 +196,7 @@ Partial Public Class RingSet
     Public ReadOnly Property MassOfExplosives As Double
         Get
             Dim toReturn As Double = 0
-            For Each cur_entity As RingEntity In Me._ringEntitiesInternal
+            For Each cur_entity As RingEntity In Me._ringEntities
 
                 If cur_entity.Ring IsNot Nothing Then
                     toReturn += cur_entity.Ring.CalculateMassOfExplosives()
@@ -214,7 +213,7 @@ Partial Public Class RingSet
     Public ReadOnly Property StemmingVolume As Double
         Get
             Dim toReturn As Double = 0
-            For Each cur_entity As RingEntity In Me._ringEntitiesInternal
+            For Each cur_entity As RingEntity In Me._ringEntities
 
                 If cur_entity.Ring IsNot Nothing Then
                     toReturn += cur_entity.Ring.CalculateStemmingVolume()
@@ -232,7 +231,7 @@ Partial Public Class RingSet
         Get
             Dim toReturn As Integer = 0
 
-            For Each cur_entity As RingEntity In Me._ringEntitiesInternal
+            For Each cur_entity As RingEntity In Me._ringEntities
 
                 If cur_entity.Ring IsNot Nothing Then
                     toReturn += cur_entity.Ring.GetPrimerCount
@@ -251,7 +250,7 @@ Partial Public Class RingSet
         Get
             Dim toReturn As Integer = 0
 
-            For Each cur_entity As RingEntity In Me._ringEntitiesInternal
+            For Each cur_entity As RingEntity In Me._ringEntities
                 If cur_entity.Ring IsNot Nothing Then
                     toReturn += cur_entity.Ring.GetDetonatorCount
                 End If
@@ -264,7 +263,7 @@ Partial Public Class RingSet
         Get
             Dim toReturn As Integer = 0
 
-            For Each cur_entity As RingEntity In Me._ringEntitiesInternal
+            For Each cur_entity As RingEntity In Me._ringEntities
 
                 If cur_entity.Ring IsNot Nothing Then
                     toReturn += cur_entity.Ring.GetBreakthroughCount
@@ -279,7 +278,7 @@ Partial Public Class RingSet
         Get
             ' This counts entities, including those with no Ring, while the other totals skip
             ' ringless entities.
-            Return Me._ringEntitiesInternal.Count
+            Return Me._ringEntities.Count
 
         End Get
     End Property
@@ -288,7 +287,7 @@ Partial Public Class RingSet
         Get
             Dim toReturn As Integer = 0
 
-            For Each cur_entity As RingEntity In Me._ringEntitiesInternal
+            For Each cur_entity As RingEntity In Me._ringEntities
 
                 If cur_entity.Ring IsNot Nothing Then
                     toReturn += cur_entity.Ring.Holes.Count
@@ -303,7 +302,7 @@ Partial Public Class RingSet
     Public ReadOnly Property LengthDrilled As Double
         Get
             Dim toReturn As Double = 0
-            For Each cur_entity As RingEntity In Me._ringEntitiesInternal
+            For Each cur_entity As RingEntity In Me._ringEntities
 
                 If cur_entity.Ring IsNot Nothing Then
                     ' This sums holes only. TotalLengthDrilled also includes pivot drilling,
@@ -323,7 +322,7 @@ Partial Public Class RingSet
         Get
             Dim toReturn As Double = 0
 
-            For Each cur_entity As RingEntity In Me._ringEntitiesInternal
+            For Each cur_entity As RingEntity In Me._ringEntities
 
 
                 If cur_entity.Ring IsNot Nothing Then
@@ -342,7 +341,7 @@ Partial Public Class RingSet
     Public ReadOnly Property TotalLengthDrilled_NoSlot As Double
         Get
             Dim toReturn As Double = 0
-            For Each cur_entity As RingEntity In Me._ringEntitiesInternal
+            For Each cur_entity As RingEntity In Me._ringEntities
 
                 If cur_entity.Ring IsNot Nothing Then
                     ' This is the same sum as LengthDrilled.
@@ -360,7 +359,7 @@ Partial Public Class RingSet
     Public ReadOnly Property TotalLengthDrilled_Slot As Double
         Get
             Dim toReturn As Double = 0
-            For Each cur_entity As RingEntity In Me._ringEntitiesInternal
+            For Each cur_entity As RingEntity In Me._ringEntities
 
                 If cur_entity.Ring IsNot Nothing Then
                     toReturn += cur_entity.Ring.CalculateLengthDrilledInSlot

@@ -20,13 +20,6 @@ Partial Public Class RingSet
     Implements UIInterfaces.IBinaryReportsCollection
 
     Private autoReDrillingActivated As Boolean
-    Private SelectedRings As RingEntity
-    Private _ringStopeLayoutParameters As StopeLayoutParameters
-    Private _ringDrillingParameters As DrillingParameters
-    Private _ringLoadingParameters As LoadingParameters
-    Private _ringPrimingParameters As PrimingParameters
-    Private _drillpath2 As AegisPath
-    Private _ringsetMesh As AegisMesh
     Private _binaryReports As ObservableCollection(Of BinaryReport)
 
     ''' <summary>
@@ -103,7 +96,7 @@ Partial Public Class RingSet
                     If Scenario IsNot Nothing AndAlso Scenario.Project IsNot Nothing Then
                         Scenario.Project.CADEntities.Remove(delring)
                     End If
-                    If delring Is SelectedRings Then
+                    If delring Is _selectedRing Then
                         SelectedRing = Nothing
                     End If
                 Next
@@ -128,7 +121,7 @@ Partial Public Class RingSet
     Private Sub ResortRingEntitiesTimerHidden(sender As Object, e As EventArgs)
         ' sort all ring entities
         For i = 0 To _ringEntities.Count - 1
-            For j = 0 To i
+            For j As Integer = 0 To i
                 If _ringEntities(j).ReferenceLineParameter > RingEntities(i).ReferenceLineParameter Then
                     _ringEntities.Move(i, j)
                 End If
@@ -152,10 +145,10 @@ Partial Public Class RingSet
                 'this changes the Severity of the ring
                 UpdateSeverity()
             End If
-        ElseIf e.PropertyName = NameOf(RingEntity.Geometry) Then
+        ElseIf e.PropertyName = RingEntity.PI_RING_GEOMETRY Then
             GeometryChanged()
             RaiseEvent GeometryChange(Me, New RingSetEventArgs(e.Element))
-        ElseIf e.PropertyName = NameOf(RingEntity.Locked) Then
+        ElseIf e.PropertyName = RingEntity.PiContainsLockedHoles Then
             OnLockedUpdated()
         End If
     End Sub
@@ -193,12 +186,12 @@ Partial Public Class RingSet
                 Dim voidMeshes As IEnumerable(Of AegisMesh) = Scenario.Project.GetAllMeshesOfType(AegisMesh.MeshType.Void)
 
                 Dim stopemeshes As IEnumerable(Of AegisMesh)
-                If _ringsetMesh Is Nothing Then
+                If _stopeOutline Is Nothing Then
                     ' The ring set mesh is the only stope mesh. Without it an empty array is
                     ' passed, never Nothing.
                     stopemeshes = New AegisMesh() {}
                 Else
-                    stopemeshes = New AegisMesh() {_ringsetMesh}
+                    stopemeshes = New AegisMesh() {_stopeOutline}
                 End If
 
                 If _ringGenerator IsNot Nothing Then
@@ -216,7 +209,7 @@ Partial Public Class RingSet
             ' Compared by reference. Reading these two properties may rebuild them, which in turn
             ' forces a new SlotModule.
             If _slotModule Is Nothing OrElse _slotModule.DrillPlacementModule IsNot Me.DrillPlacementModule OrElse _slotModule.RingGenerator IsNot Me.RingGenerator Then
-                _slotModule = New SlotModule(Me.DrillPlacementModule, Me.RingGenerator, _drillpath2)
+                _slotModule = New SlotModule(Me.DrillPlacementModule, Me.RingGenerator, _referenceLine)
             End If
             Return _slotModule
         End Get
@@ -224,10 +217,10 @@ Partial Public Class RingSet
 
     Public Sub CreateRingGenerator(ByVal voidMeshes As IEnumerable(Of AegisMesh), ByVal contactMeshes As IEnumerable(Of AegisMesh))
         ' Create takes stope meshes before contact meshes, unlike this method's parameters.
-        _ringGenerator = UUBase.RingGeneration.RingGenerator.Create(voidMeshes, If(_ringsetMesh Is Nothing, New AegisMesh() {}, New AegisMesh() {_ringsetMesh}), contactMeshes, _drillRig)
+        _ringGenerator = UUBase.RingGeneration.RingGenerator.Create(voidMeshes, If(_stopeOutline Is Nothing, New AegisMesh() {}, New AegisMesh() {_stopeOutline}), contactMeshes, _drillRig)
         ' The stope-limit flag is copied only when layout parameters exist. Otherwise the
         ' generator keeps its own default.
-        If _ringStopeLayoutParameters IsNot Nothing Then _ringGenerator.StopDrillingIfOutsideStopeLimit = _ringStopeLayoutParameters.StopDrillingIfOutsideStopeLimit
+        If _stopeLayoutParameters IsNot Nothing Then _ringGenerator.StopDrillingIfOutsideStopeLimit = _stopeLayoutParameters.StopDrillingIfOutsideStopeLimit
     End Sub
 
     Public Sub CreateDrillPlacementModule(voidMeshes As IEnumerable(Of AegisMesh))
@@ -254,16 +247,16 @@ Partial Public Class RingSet
         newbie.RingSet = Me
         ' Only missing parameters are filled from the set's defaults. Parameters already on the
         ' ring are kept.
-        If newbie.DrillingParameters Is Nothing AndAlso _ringDrillingParameters IsNot Nothing Then
-            newbie.DrillingParameters = _ringDrillingParameters.Clone
+        If newbie.DrillingParameters Is Nothing AndAlso _drillingParameters IsNot Nothing Then
+            newbie.DrillingParameters = _drillingParameters.Clone
         End If
 
-        If newbie.LoadingParameters Is Nothing AndAlso _ringLoadingParameters IsNot Nothing Then
-            newbie.LoadingParameters = _ringLoadingParameters.Clone
+        If newbie.LoadingParameters Is Nothing AndAlso _loadingParameters IsNot Nothing Then
+            newbie.LoadingParameters = _loadingParameters.Clone
         End If
 
-        If newbie.PrimingParameters Is Nothing AndAlso _ringPrimingParameters IsNot Nothing Then
-            newbie.PrimingParameters = _ringPrimingParameters.Clone
+        If newbie.PrimingParameters Is Nothing AndAlso _primingParameters IsNot Nothing Then
+            newbie.PrimingParameters = _primingParameters.Clone
         End If
 
         If newbie.Ring Is Nothing Then ReDrill(newbie, cancellationToken, True, False)
@@ -332,10 +325,10 @@ Partial Public Class RingSet
                     Dim voidMeshes As IEnumerable(Of AegisMesh) = Me.Scenario.Project.GetAllMeshesOfType(AegisMesh.MeshType.Void)
                     Dim contactmeshes As IEnumerable(Of AegisMesh) = Me.Scenario.Project.GetAllContactMeshes
                     Dim stopemeshes As IEnumerable(Of AegisMesh)
-                    If Me._ringsetMesh Is Nothing Then
+                    If Me._stopeOutline Is Nothing Then
                         stopemeshes = New AegisMesh() {}
                     Else
-                        stopemeshes = New AegisMesh() {Me._ringsetMesh}
+                        stopemeshes = New AegisMesh() {Me._stopeOutline}
                     End If
                     generator = UUBase.RingGeneration.RingGenerator.Create(voidMeshes, stopemeshes, contactmeshes, current_drill)
                 End If
@@ -348,10 +341,10 @@ Partial Public Class RingSet
                 Dim voidMeshes = Me.Scenario.Project.GetAllMeshesOfType(AegisMesh.MeshType.Void)
                 Dim contactmeshes As IEnumerable(Of AegisMesh) = Me.Scenario.Project.GetAllContactMeshes
                 Dim stopemeshes As IEnumerable(Of AegisMesh)
-                If Me._ringsetMesh Is Nothing Then
+                If Me._stopeOutline Is Nothing Then
                     stopemeshes = New AegisMesh() {}
                 Else
-                    stopemeshes = New AegisMesh() {Me._ringsetMesh}
+                    stopemeshes = New AegisMesh() {Me._stopeOutline}
                 End If
                 generator = UUBase.RingGeneration.RingGenerator.Create(voidMeshes, stopemeshes, contactmeshes, current_drill)
 
@@ -364,10 +357,10 @@ Partial Public Class RingSet
             Dim voidMeshes As IEnumerable(Of AegisMesh) = Me.Scenario.Project.GetAllMeshesOfType(AegisMesh.MeshType.Void)
             Dim contactmeshes As IEnumerable(Of AegisMesh) = Me.Scenario.Project.GetAllContactMeshes
             Dim stopemeshes As IEnumerable(Of AegisMesh)
-            If Me._ringsetMesh Is Nothing Then
+            If Me._stopeOutline Is Nothing Then
                 stopemeshes = New AegisMesh() {}
             Else
-                stopemeshes = New AegisMesh() {Me._ringsetMesh}
+                stopemeshes = New AegisMesh() {Me._stopeOutline}
             End If
             generator = UUBase.RingGeneration.RingGenerator.Create(voidMeshes, stopemeshes, contactmeshes, current_drill)
 
@@ -381,7 +374,7 @@ Partial Public Class RingSet
         End If
 
         ' Uses the possibly cloned drill and the generator chosen above.
-        ReDrill(ring_to_redrill, current_drill, generator, cancellation_token)
+        ReDrillAroundSlot(ring_to_redrill, current_drill, generator, cancellation_token)
 
     End Sub
 

@@ -21,9 +21,6 @@ Partial Public Class RingSet
 
 	Private regenerateRingsOnPropertyChanges As Boolean
 
-	Private mDrillRig As Core.DrillRig
-	Private _rg As UUBase.RingGeneration.RingGenerator
-	Private _drill_placement As UUBase.RingGeneration.DrillPlacementModule
 
 
 #Region " ReDrill"
@@ -65,7 +62,7 @@ Partial Public Class RingSet
 			If ringEntity.SlotParameters IsNot Nothing Then
 				' An edited slot is kept unless forceSlotReDrill is set. The pivoting region is
 				' passed to slot placement only when it was set manually.
-				If ringEntity.EditState = EditState.Unedited OrElse forceSlotReDrill Then
+				If ringEntity.EditState = RingEntity.EditStates.Unedited OrElse forceSlotReDrill Then
 					' Any missing link in this chain means the drill region is not ignored.
 					Dim ignoreDrillRegion As Boolean = If(ringEntity?.RingSet?.Scenario?.Project?.GlobalSettings?.Theme?.IgnoreDrillRegionForSlotPlacement, False)
 					ringEntity.Ring.Slot = Me.SlotModule.PlaceSlot(ringEntity.getPlane, ringEntity.getDrillDirection, ringEntity.SlotParameters, ringEntity.Azimuth, If(ringEntity.PivotingRegionIsManual, ringEntity.PivotingRegion, Nothing), ringEntity.UsePivotingRegionAsDrift, ignoreDrillRegion)
@@ -75,11 +72,11 @@ Partial Public Class RingSet
 				End If
 			End If
 
-			If mDrillRig IsNot Nothing Then
+			If _drillRig IsNot Nothing Then
 
 				' The pivot overrides below are assigned to the object returned by Clone, not to
-				' mDrillRig itself.
-				Dim newDrill As Core.DrillRig = mDrillRig.Clone
+				' _drillRig itself.
+				Dim newDrill As Core.DrillRig = _drillRig.Clone
 
 				'Pivots
 				If ringEntity.Ring IsNot Nothing AndAlso ignore_drill_fixed_pivots Then
@@ -227,18 +224,18 @@ Partial Public Class RingSet
 #End Region
 
 
-	Public ReadOnly Property LoadingModule As LoadingModule4 Implements Aegis.UIInterfaces.IBinaryReportsCollection.LoadingModule
+	Public ReadOnly Property LoadingModule As LoadingModule4
 		Get
-			If _loading_module Is Nothing Then
-				_loading_module = New LoadingModule4
+			If _loadingModule Is Nothing Then
+				_loadingModule = New LoadingModule4
 			End If
-			Return _loading_module
+			Return _loadingModule
 		End Get
 	End Property
 
 #Region " ReLoad "
 
-	Public Sub ReLoad(ringEntity As RingEntity) Implements Aegis.UIInterfaces.IBinaryReportsCollection.ReLoad
+	Public Sub ReLoad(ringEntity As RingEntity)
 		'Load the ring
 		ringEntity.Reload(ringEntity.Ring.Holes, Me.LoadingModule, PrimingModule)
 		ringEntity.ReloadSlot()
@@ -276,28 +273,26 @@ Partial Public Class RingSet
 		Next
 	End Sub
 
-	Private _loading_module As LoadingModule4
 
 #End Region
 
 #Region " RePrime "
 
-	Private _priming_module3 As PrimingModule
-	Public ReadOnly Property PrimingModule As PrimingModule Implements Aegis.UIInterfaces.IBinaryReportsCollection.PrimingModule
+	Public ReadOnly Property PrimingModule As PrimingModule
 		Get
-			If _priming_module3 Is Nothing Then
-				_priming_module3 = New PrimingModule
+			If _primingModule Is Nothing Then
+				_primingModule = New PrimingModule
 			End If
-			Return _priming_module3
+			Return _primingModule
 		End Get
 	End Property
 
-	Public Sub RePrime(ringEntity As RingEntity, Optional notifyChange As Boolean = True) Implements Aegis.UIInterfaces.IBinaryReportsCollection.RePrime
+	Public Sub RePrime(ringEntity As RingEntity, Optional notifyChange As Boolean = True)
 		'Load the ring
 		ringEntity.RePrime(ringEntity.Ring.Holes, Me.PrimingModule, notifyChange)
 	End Sub
 
-	Public Sub RePrimeSlot(ringEntity As RingEntity) Implements Aegis.UIInterfaces.IBinaryReportsCollection.RePrimeSlot
+	Public Sub RePrimeSlot(ringEntity As RingEntity)
 		'Load the ring
 		If ringEntity?.Ring?.Slot?.Holes IsNot Nothing AndAlso ringEntity.PrimingParameters IsNot Nothing AndAlso ringEntity.PrimingParameters.Primer IsNot Nothing Then
 			PrimingModule?.primeHoles(ringEntity.Ring.Slot.Holes, ringEntity.PrimingParameters)
@@ -310,20 +305,19 @@ Partial Public Class RingSet
 
 #End Region
 
-	Private _surveyed_holes_data As List(Of SurveyedHoleData)
 
 	Public Sub AddSurveyedRingImportInformation(data As SurveyedHoleData)
 		If data IsNot Nothing Then
-			If Me._surveyed_holes_data Is Nothing Then
-				Me._surveyed_holes_data = New List(Of SurveyedHoleData)
+			If Me._surveyedHoleData Is Nothing Then
+				Me._surveyedHoleData = New List(Of SurveyedHoleData)
 			End If
-			Me._surveyed_holes_data.Add(data)
+			Me._surveyedHoleData.Add(data)
 		End If
 	End Sub
 
 	Public Sub ResetMeshDependancies()
-		Me._rg = Nothing
-		Me._drill_placement = Nothing
+		Me._ringGenerator = Nothing
+		Me._drillPlacementModule = Nothing
 	End Sub
 
 	Public Sub RenameHoles(ringEntity As RingEntity)
@@ -416,7 +410,7 @@ Partial Public Class RingSet
 		Dim v0 = ring.RingSet.ReferenceLine.points(0)
 		Dim v1 = CType(ring.RingSet.ReferenceLine.getSegmentAt(0.0), Line).Direction
 
-		Dim plane = getRingReferenceLinePlane(v1, v0, 0)
+		Dim plane = PlaneWithRightFacingX(v1, v0, 0)
 
 		Dim ring_line As Line = Nothing
 		If Not ring.Ring.plane.IsParallelTo(plane) Then

@@ -24,18 +24,8 @@ Imports UUBase.UIInterfaces
 Partial Public Class RingSet
     Implements UUBase.Common.Core.Interfaces.ICoreEntity, INotifyPropertyChanged, ICloneable, IExportable, Aegis.UIInterfaces.IBinaryReportsCollection
 
-    Private _ShortName As String
-    Private _ImportDateTime As Date
-    Private _SourceType As SourceType
-    Private _FileLocation As String
     Private _IsMergedRingSet As Boolean
-    Private _SurveyPath_Filtered As AegisPath
-    Private _SurveyMarkersPath As AegisPath
-    Private _bDownholes As Boolean
-    Private _SurveyPath As AegisPath
-    Private _RigParameters As UUBase.Common.Core.DrillRig
     Private _SerializationId As String
-    Private _SequentialRingNamingConvention As UUBase.Common.Names.RingNamingConvention
     Private _AutoGenerateCircles As Boolean
     Private _CircleRadius_Collar As Double
     Private _CircleRadius_Toe As Double
@@ -46,7 +36,7 @@ Partial Public Class RingSet
     Private _PrimerTotals As Dictionary(Of UUBase.Common.Core.Primer, Integer)
     Private _DetonatorTotals As Dictionary(Of Tuple(Of UUBase.Common.Core.Detonator, Double), Integer)
     Private _RecalculateFlag As Boolean
-    Private ReadOnly _BinaryVersionSupport As Dictionary(Of Integer, Integer)
+    Private ReadOnly _BinaryVersionSupport As New Dictionary(Of Integer, Integer) From {{71, 22}}
 
     'Can be used to project an object's coordinates into the XY plane of the input coordinate plane
     'Transformation matrix freezes the XY plane coordinates in place, so references of the object onto that specific coordinate plane don't shift as we swing down 'theta'
@@ -123,7 +113,7 @@ Partial Public Class RingSet
             ' scaled by that length: 5 units along a 200-unit path adds 0.025. The survey path
             ' must be a PiecewiseLinearPath3 of nonzero length, and DirectCast throws on any other
             ' type.
-            r.ReferenceLineParameter += distance / DirectCast(Me._SurveyPath, PiecewiseLinearPath3).length
+            r.ReferenceLineParameter += distance / DirectCast(Me._referenceLine, PiecewiseLinearPath3).length
             If (selectRings = True) Then
                 Me.SelectedRing = r
             End If
@@ -224,14 +214,14 @@ Partial Public Class RingSet
                 ' every field after it.
                 Dim version As Integer = .ReadInt32()
                 VersionHelpers.CheckVersion(
-                        DictionaryHelpers.RetrieveValueFromSparseDictionary(Of Integer)(_BinaryVersionSupport, 1000),
+                        calmeZo.Utilities.Helpers.DictionaryHelpers.RetrieveValueFromSparseDictionary(Of Integer)(_BinaryVersionSupport, 1000),
                         version,
                         Me.GetType().Name
                     )
 
-                Me._ShortName = .ReadString()
-                Me._SourceType = .ReadInt32()
-                Me._FileLocation = .ReadString()
+                Me._id = .ReadString()
+                Me._source = .ReadInt32()
+                Me._sourceFile = .ReadString()
 
                 Dim strDT As String = .ReadString()
 
@@ -244,7 +234,7 @@ Partial Public Class RingSet
                     xDT = DateTime.Now
                 End Try
 
-                Me._ImportDateTime = xDT
+                Me._createDate = xDT
 
 
                 Me._IsMergedRingSet = .ReadBoolean()
@@ -334,13 +324,13 @@ Partial Public Class RingSet
                     Me.RingEntities.Add(re)
                 Next
 
-                Me._bDownholes = .ReadBoolean()
+                Me._downholes = .ReadBoolean()
 
                 ' Before version 8 Downholes was stored once for the whole set, so every ring
                 ' inherits it.
                 If (version < 8) Then
                     For Each re As RingEntity In Me.RingEntities
-                        re.Downholes = Me._bDownholes
+                        re.Downholes = Me._downholes
                     Next
                 End If
 
@@ -350,26 +340,26 @@ Partial Public Class RingSet
                     If (.ReadBoolean() = True) Then
                         Dim sp As PiecewiseLinearPath3 = New PiecewiseLinearPath3(stream)
                         Dim aePath As AegisPath = New AegisPath(sp.points, System.Drawing.Color.Black, String.Empty, String.Empty)
-                        Me._SurveyPath = aePath
+                        Me._referenceLine = aePath
                     End If
 
                     If (.ReadBoolean() = True) Then
                         Dim sp As PiecewiseLinearPath3 = New PiecewiseLinearPath3(stream)
                         Dim aePath As AegisPath = New AegisPath(sp.points, System.Drawing.Color.Black, String.Empty, String.Empty)
-                        Me._SurveyPath_Filtered = aePath
+                        Me._targetLine = aePath
                     End If
                 Else
                     If (.ReadBoolean() = True) Then
-                        Me._SurveyPath = New AegisPath(stream)
+                        Me._referenceLine = New AegisPath(stream)
                     End If
 
                     If (.ReadBoolean() = True) Then
-                        Me._SurveyPath_Filtered = New AegisPath(stream)
+                        Me._targetLine = New AegisPath(stream)
                     End If
                 End If
 
                 If (.ReadBoolean() = True) Then
-                    Me._RigParameters = New DrillRig(stream)
+                    Me._drillRig = New DrillRig(stream)
                 End If
 
                 ' Versions up to 5 carried an older report layout, and all of it is skipped. It
@@ -418,7 +408,7 @@ Partial Public Class RingSet
 
                 If (version >= 5) Then
                     If (.ReadBoolean() = True) Then
-                        Me._SequentialRingNamingConvention = New RingNamingConvention(New SequentialNamingConvention(stream))
+                        Me._ringNamingConvention = New RingNamingConvention(New SequentialNamingConvention(stream))
                     End If
                 End If
 
@@ -457,7 +447,7 @@ Partial Public Class RingSet
 
                 If (version >= 11) Then
                     If (.ReadBoolean() = True) Then
-                        Me._HoleNamingConvention = New SequentialNamingConvention(stream)
+                        Me._holeNamingConventions = New SequentialNamingConvention(stream)
                     End If
                 End If
 
@@ -465,11 +455,11 @@ Partial Public Class RingSet
                     If version < 18 Then
                         If (.ReadBoolean() = True) Then
                             Dim sp As PiecewiseLinearPath3 = New PiecewiseLinearPath3(stream)
-                            Me._SurveyMarkersPath = New AegisPath(sp.points, System.Drawing.Color.Black, String.Empty, String.Empty)
+                            Me._offsetLine = New AegisPath(sp.points, System.Drawing.Color.Black, String.Empty, String.Empty)
                         End If
                     Else
                         If (.ReadBoolean() = True) Then
-                            Me._SurveyMarkersPath = New AegisPath(stream)
+                            Me._offsetLine = New AegisPath(stream)
                         End If
                     End If
                 End If

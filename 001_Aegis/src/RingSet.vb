@@ -175,7 +175,6 @@ Partial Public Class RingSet
 
     Private _ringEntities As ObservableCollectionWithElementPropertyChanged(Of RingEntity)
 
-    Private _binaryReportCollection As ObjectModel.ObservableCollection(Of BinaryReport)
 
     Private _ringGenerator As UUBase.RingGeneration.RingGenerator
     Private _slotModule As UUBase.RingGeneration.SlotModule
@@ -212,7 +211,7 @@ Partial Public Class RingSet
         End Set
     End Property
 
-    Public Property ID As String
+    Public Property ID As String Implements ICoreEntity.ID
         Get
             Return _id
         End Get
@@ -376,4 +375,227 @@ Partial Public Class RingSet
 
 #End Region
 
+#Region "Constructors"
+
+    Public Enum SourceType
+        None
+        Generated
+        Imported
+        Surveyed
+    End Enum
+
+    ''' <summary>A new ring set, shown, without rings yet.</summary>
+    Public Sub New(id As String, source As SourceType, Optional sourceFile As String = "", Optional referenceLine As AegisPath = Nothing, Optional drill As DrillRig = Nothing)
+        Initialize()
+        _id = id
+        _source = source
+        _sourceFile = sourceFile
+        _referenceLine = referenceLine
+        _drillRig = drill
+        _createDate = Date.Now
+    End Sub
+
+    ''' <summary>Reads a ring set written by writeToStream.</summary>
+    Public Sub New(stream As IO.Stream)
+        Initialize()
+        ReadBinary(stream)
+    End Sub
+
+    Private Sub Initialize()
+        _visible = True
+        _ringEntities = New ObservableCollectionWithElementPropertyChanged(Of RingEntity)
+        AttachRingEntitiesCollectionChangedHandler()
+        AddHandler _ringEntities.ElementPropertyChanged, AddressOf OnChildEntityPropertyChanged
+        _binaryReports = New ObjectModel.ObservableCollection(Of BinaryReport)
+    End Sub
+
+#End Region
+
+#Region "Members the pieces call"
+
+    ''' <summary>The reference line may change while no hole of the set is locked.</summary>
+    Public ReadOnly Property Editable As Boolean
+        Get
+            Return Not ContainsLockedHoles
+        End Get
+    End Property
+
+    ''' <summary>Every hole of the set: each ring's holes and its slot's holes.</summary>
+    Public Function GetAllHoles() As List(Of Hole)
+        Dim holes As New List(Of Hole)
+        For Each re As RingEntity In RingEntities
+            If re.Ring Is Nothing Then Continue For
+            holes.AddRange(re.Ring.Holes)
+            If re.Ring.Slot IsNot Nothing Then holes.AddRange(re.Ring.Slot.Holes)
+        Next
+        Return holes
+    End Function
+
+    ''' <summary>The rings are put back in reference-line order once the program is idle.</summary>
+    Private Sub GeometryChanged()
+        ClearConsumableTotals()
+        If _geometryHasChanged Then Return
+        _geometryHasChanged = True
+        AddHandler Application.Idle, AddressOf ResortRingEntitiesTimerHidden
+    End Sub
+
+    ''' <summary>A ring's drilling error changed: the set's drawing of its rings' errors follows.</summary>
+    Private Sub UpdateSeverity()
+        OnPropertyChanged(RingEntity.ERROR_DATA_PROPERTY_IDENTIFIER)
+    End Sub
+
+    ''' <summary>The totals queued for recalculation are cleared once the program is idle.</summary>
+    Private Sub OnApplicationIdle(sender As Object, e As EventArgs)
+        RemoveHandler Application.Idle, AddressOf OnApplicationIdle
+        _RecalculateFlag = False
+        ClearConsumableTotals()
+    End Sub
+
+    Public Function Clone() As RingSet
+        Dim stream As New IO.MemoryStream()
+        writeToStream(stream, calmeZo.Aegis.Base.Version.MostRecent)
+        stream.Seek(0, IO.SeekOrigin.Begin)
+        Dim copy As New RingSet(stream)
+        copy.StopeOutline = StopeOutline
+        Return copy
+    End Function
+
+    Public Function CloneImplementation() As Object Implements ICloneable.Clone
+        Return Clone()
+    End Function
+
+    ''' <summary>
+    ''' The ring set as ReadBinary reads it at the current version: its rings through
+    ''' RingEntityBinarySerialization, its lines, drill, parameters, naming, display settings and
+    ''' reports. Its stope outline is written by the project.
+    ''' </summary>
+    Public Sub writeToStream(outputStream As IO.Stream, saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
+        Dim version As Integer
+        Try
+            version = calmeZo.Utilities.Helpers.DictionaryHelpers.RetrieveValueFromSparseDictionary(_BinaryVersionSupport, CInt(saveAsReleaseVersion))
+        Catch
+            Throw New calmeZo.Utilities.Serialization.Binary.VersionToWriteNotSupportedException(Me)
+        End Try
+        Dim w As New IO.BinaryWriter(outputStream)
+        w.Write(version)
+        w.Write(If(_id, String.Empty))
+        w.Write(CInt(_source))
+        w.Write(If(_sourceFile, String.Empty))
+        w.Write(_createDate.ToUniversalTime().ToString("O", Globalization.CultureInfo.InvariantCulture))
+        w.Write(_IsMergedRingSet)
+        w.Write(_ringEntities.Count)
+        w.Flush()
+        For Each re As RingEntity In _ringEntities
+            RingEntityBinarySerialization.Write(re, outputStream, saveAsReleaseVersion)
+        Next
+        w.Write(_downholes)
+        WritePath(w, _referenceLine, outputStream, saveAsReleaseVersion)
+        WritePath(w, _targetLine, outputStream, saveAsReleaseVersion)
+        w.Write(_drillRig IsNot Nothing)
+        w.Flush()
+        If _drillRig IsNot Nothing Then _drillRig.Write(outputStream, saveAsReleaseVersion)
+        w.Write(0) ' no reports of the old kind
+        w.Write(_ringNamingConvention IsNot Nothing)
+        w.Flush()
+        If _ringNamingConvention IsNot Nothing Then _ringNamingConvention.Write(outputStream, saveAsReleaseVersion)
+        w.Write(_stopeLayoutParameters IsNot Nothing)
+        w.Flush()
+        If _stopeLayoutParameters IsNot Nothing Then _stopeLayoutParameters.writeToStream(outputStream, saveAsReleaseVersion)
+        w.Write(_drillingParameters IsNot Nothing)
+        w.Flush()
+        If _drillingParameters IsNot Nothing Then _drillingParameters.writeToStream(outputStream, saveAsReleaseVersion)
+        w.Write(_loadingParameters IsNot Nothing)
+        w.Flush()
+        If _loadingParameters IsNot Nothing Then _loadingParameters.writeToStream(outputStream, saveAsReleaseVersion)
+        w.Write(_primingParameters IsNot Nothing)
+        w.Flush()
+        If _primingParameters IsNot Nothing Then _primingParameters.writeToStream(outputStream, saveAsReleaseVersion)
+        w.Write(If(_selectedRing Is Nothing, -1, _ringEntities.IndexOf(_selectedRing)))
+        w.Write(_ringEntities.Count)
+        For Each re As RingEntity In _ringEntities
+            w.Write(re.HoleNamingConvention IsNot Nothing)
+            w.Flush()
+            If re.HoleNamingConvention IsNot Nothing Then re.HoleNamingConvention.Write(outputStream, saveAsReleaseVersion)
+        Next
+        w.Write(_holeNamingConventions IsNot Nothing)
+        w.Flush()
+        If _holeNamingConventions IsNot Nothing Then _holeNamingConventions.Write(outputStream, saveAsReleaseVersion)
+        WritePath(w, _offsetLine, outputStream, saveAsReleaseVersion)
+        w.Write(_AutoGenerateCircles)
+        w.Write(_CircleRadius_Collar)
+        w.Write(_CircleRadius_Toe)
+        w.Write(_surveyedHoleData IsNot Nothing)
+        If _surveyedHoleData IsNot Nothing Then
+            w.Write(_surveyedHoleData.Count)
+            w.Flush()
+            For Each data As SurveyedHoleData In _surveyedHoleData
+                data.Write(outputStream, saveAsReleaseVersion)
+            Next
+        End If
+        w.Write(_AutoGenerateCircles2)
+        w.Write(_CircleRadius_Collar2)
+        w.Write(_CircleRadius_Toe2)
+        w.Write(If(_SerializationId, String.Empty))
+        w.Write(UUBase.Common.Serialization.JSONHelper.Serialize(Aegis.Serialization.RingSetDisplaySettingsDP.GetDataPackage(DisplaySettings), Aegis.Serialization.SerializationBinder.SerializationSettings()))
+        w.Write(_binaryReports.Count)
+        w.Flush()
+        For Each report As BinaryReport In _binaryReports
+            report.Write(outputStream, saveAsReleaseVersion)
+        Next
+        w.Flush()
+    End Sub
+
+    Private Shared Sub WritePath(w As IO.BinaryWriter, path As AegisPath, outputStream As IO.Stream, saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
+        w.Write(path IsNot Nothing)
+        w.Flush()
+        If path IsNot Nothing Then path.WriteToStream(outputStream, saveAsReleaseVersion)
+    End Sub
+
+#End Region
+
+#Region "IExportable"
+
+    Public Function Name() As String Implements IExportable.Name
+        Return Me.ID
+    End Function
+
+    Public Function GetRings() As List(Of RingEntity) Implements IExportable.GetRings
+        Return RingEntities.ToList()
+    End Function
+
+    Public Function GetHoles() As List(Of Hole) Implements IExportable.GetHoles
+        Return RingEntities.SelectMany(Function(r) r.GetHoles()).ToList()
+    End Function
+
+    Public Function GetHoleCollars() As List(Of Tuple(Of UUBase.Common.Math.Geometry.Point3, RingEntity, Hole)) Implements IExportable.GetHoleCollars
+        Return RingEntities.SelectMany(Function(r) If(RingEntityAccessors.GetAllCollars(r), New List(Of Tuple(Of UUBase.Common.Math.Geometry.Point3, RingEntity, Hole)))).ToList()
+    End Function
+
+    Public Function GetHoleToes() As List(Of Tuple(Of UUBase.Common.Math.Geometry.Point3, RingEntity, Hole)) Implements IExportable.GetHoleToes
+        Return RingEntities.SelectMany(Function(r) If(RingEntityAccessors.GetAllHoleToes(r), New List(Of Tuple(Of UUBase.Common.Math.Geometry.Point3, RingEntity, Hole)))).ToList()
+    End Function
+
+    Public Function GetHolePivots() As List(Of Tuple(Of UUBase.Common.Math.Geometry.Point3, RingEntity)) Implements IExportable.GetHolePivots
+        Return RingEntities.SelectMany(Function(r) If(RingEntityAccessors.GetAllPivots(r), New List(Of Tuple(Of UUBase.Common.Math.Geometry.Point3, RingEntity)))).ToList()
+    End Function
+
+    Public Function GetReferenceLines() As List(Of AegisPath) Implements IExportable.GetReferenceLines
+        Return If(ReferenceLine Is Nothing, New List(Of AegisPath), New List(Of AegisPath) From {ReferenceLine})
+    End Function
+
+#End Region
+
 End Class
+
+''' <summary>A ring of the set changed its geometry.</summary>
+Public Class RingSetEventArgs
+    Inherits EventArgs
+
+    Public Sub New(ringEntity As RingEntity)
+        Me.RingEntity = ringEntity
+    End Sub
+
+    Public ReadOnly Property RingEntity As RingEntity
+End Class
+
+Public Delegate Sub GeometryChangeEventHandler(sender As Object, e As RingSetEventArgs)

@@ -99,7 +99,7 @@ Public Class RingSetDisplaySettings
     ''' elsewhere stay valid. This object raises no PropertyChanged. Nothing, or any other type, is
     ''' ignored.
     ''' </summary>
-    Public Sub Load(item As IBindableObject)
+    Public Sub Load(item As IBindableObject) Implements IBindableObject.Load
         Dim source As RingSetDisplaySettings
         source = TryCast(item, RingSetDisplaySettings)
         If source IsNot Nothing Then

@@ -109,7 +109,7 @@ Partial Public Class RingViewRemoteDrillingDisplaySettings
     ''' single ValuesLoaded at the end. If item is Nothing or another type, the method returns and
     ''' nothing changes.
     ''' </summary>
-    Public Sub Load(item As IBindableObject)
+    Public Sub Load(item As IBindableObject) Implements IBindableObject.Load
         Dim val As RingViewRemoteDrillingDisplaySettings = TryCast(item, RingViewRemoteDrillingDisplaySettings)
         If val Is Nothing Then
             Exit Sub

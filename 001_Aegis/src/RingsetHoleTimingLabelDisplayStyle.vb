@@ -154,7 +154,7 @@ Public Class RingsetHoleTimingLabelDisplayStyle
         Return Clone()
     End Function
 
-    Public Sub Load(ByVal item As IBindableObject)
+    Public Sub Load(ByVal item As IBindableObject) Implements IBindableObject.Load
         ' Nothing or any other type leaves this instance unchanged.
         Dim other = TryCast(item, RingsetHoleTimingLabelDisplayStyle)
         If other Is Nothing Then Return

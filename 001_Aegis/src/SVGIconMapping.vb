@@ -36,7 +36,7 @@ Public Class SVGIconMapping
         End Set
     End Property
 
-    Public Sub Load(ByVal settings As IBindableObject)
+    Public Sub Load(ByVal settings As IBindableObject) Implements IBindableObject.Load
         ' Loading from itself does nothing, and any object that is not an SVGIconMapping is
         ' ignored.
         If Not ReferenceEquals(Me, settings) Then

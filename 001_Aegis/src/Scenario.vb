@@ -24,6 +24,32 @@ Partial Public Class Scenario
     Implements INotifyPropertyChanged, ICoreEntity, ICloneable, IExportable, IBinaryReportsCollection
     Public Shared DEFAULT_PREFIX As String = My.Resources.UI_Strings.str_Scenario
 
+    ''' <summary>A scenario under the default name.</summary>
+    Public Sub New()
+        Me.New(DEFAULT_PREFIX)
+    End Sub
+
+    ''' <summary>An empty scenario: no ring sets, blasts or reports yet.</summary>
+    Public Sub New(id As String)
+        Initialize()
+        _id = id
+    End Sub
+
+    ''' <summary>Reads a scenario written by WriteToStream.</summary>
+    ''' <exception cref="LoadingException"></exception>
+    Public Sub New(inputStream As Stream)
+        Initialize()
+        LoadFromStream(inputStream)
+    End Sub
+
+    Private Sub Initialize()
+        _colorWheel = New ColorWheel()
+        _ringSets = New ObservableCollectionWithElementPropertyChanged(Of RingSet)
+        AddHandler _ringSets.CollectionChanged, AddressOf RingSets_CollectionChanged
+        _blasts = New BlastCollection(Me)
+        _binaryReports = New ObservableCollection(Of BinaryReport)
+    End Sub
+
     Private _colorWheel As ColorWheel
     Private _project As Project
     Public Const PI_PROJECT_REFERENCE As String = "Project"
@@ -41,7 +67,7 @@ Partial Public Class Scenario
 
     Private _id As String
     Public Const PI_ID As String = "Id"
-    Public Property ID As String
+    Public Property ID As String Implements ICoreEntity.ID
         Get
             Return _id
         End Get
@@ -174,7 +200,7 @@ Partial Public Class Scenario
     ''' Maps an application release to the file version written for it. Lookups are sparse, so a
     ''' release with no entry of its own is resolved through RetrieveValueFromSparseDictionary.
     ''' </summary>
-    Private ReadOnly _fileVersions As Dictionary(Of Integer, Integer)
+    Private ReadOnly _fileVersions As New Dictionary(Of Integer, Integer) From {{71, 12}}
 
     ''' <summary>
     ''' A Replace action carries both OldItems and NewItems, so both branches can run for a

@@ -11,6 +11,27 @@ Public Class ScenarioBlastsBackup
     Dim primeTimes As Dictionary(Of UUBase.Common.Core.PrimingPoint, Double)
     Dim backedUpScenario As Scenario
 
+    ''' <summary>Each charge's blast and each priming point's prime time in the scenario, as they are now.</summary>
+    Public Sub New(scenario As Scenario)
+        backedUpScenario = scenario
+        chargeBlastIds = New Dictionary(Of Charge, Integer)
+        primeTimes = New Dictionary(Of UUBase.Common.Core.PrimingPoint, Double)
+        If scenario Is Nothing Then Return
+        For Each ringSet In scenario.RingSets
+            For Each ringEntity In ringSet.RingEntities
+                If ringEntity.Ring Is Nothing Then Continue For
+                For Each hole In ringEntity.Ring.GetRingAndSlotHoles()
+                    For Each charge In hole.Charges
+                        chargeBlastIds(charge) = charge.BlastId
+                        For Each pp In charge.primingPoints
+                            primeTimes(pp) = pp.PrimeTime
+                        Next
+                    Next
+                Next
+            Next
+        Next
+    End Sub
+
     Public ReadOnly Property BlastChanged() As Boolean
         Get
             ' Without a snapshot, nothing is reported as changed.

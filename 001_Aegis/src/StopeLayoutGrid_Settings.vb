@@ -214,7 +214,7 @@ Public Class StopeLayoutGrid_Settings
         End Set
     End Property
 
-    Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler
+    Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
 
     ''' <summary>
     ''' Raises the event with this object as sender. With no handlers attached, it does nothing.
@@ -227,7 +227,7 @@ Public Class StopeLayoutGrid_Settings
     ''' Copies every setting from another instance through the public setters. Listeners get one
     ''' PropertyChanged per value that actually differs, and a differing Units raises five.
     ''' </summary>
-    Public Sub Load(settings As IBindableObject)
+    Public Sub Load(settings As IBindableObject) Implements IBindableObject.Load
         Dim stopeGridLayoutSettings As StopeLayoutGrid_Settings = TryCast(settings, StopeLayoutGrid_Settings)
         ' A null argument, or any IBindableObject that is not this class, leaves every setting
         ' untouched and raises nothing.

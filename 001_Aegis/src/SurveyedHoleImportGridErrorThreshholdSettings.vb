@@ -98,7 +98,7 @@ Public Class SurveyedHoleImportGridErrorThreshholdSettings
     ''' Anything that is Nothing or of another type is ignored without error. Each copied limit
     ''' raises PropertyChanged only if it actually changes.
     ''' </summary>
-    Public Sub Load(settings As IBindableObject)
+    Public Sub Load(settings As IBindableObject) Implements IBindableObject.Load
         Dim setts = TryCast(settings, SurveyedHoleImportGridErrorThreshholdSettings)
         If setts Is Nothing Then Exit Sub
 

@@ -3,7 +3,7 @@ Imports System.ComponentModel
 Public Class SurveyedHolesManualImportGridSettings
     Implements UUBase.Common.Core.Interfaces.IBindableObject
 
-    Public Event PropertyChanged As PropertyChangedEventHandler
+    Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
     Public Sub OnPropertyChanged(property_str As String)
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(property_str))

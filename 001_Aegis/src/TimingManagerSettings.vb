@@ -12,7 +12,7 @@ Public Class TimingManagerSettings
 
 
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
-    Public Sub OnPropertyChanged(str As String) Implements IBindableObject.OnPropertyChanged
+    Public Sub OnPropertyChanged(str As String)
         RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(str))
     End Sub
 #End Region

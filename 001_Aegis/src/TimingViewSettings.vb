@@ -347,7 +347,7 @@ Public Class TimingViewSettings
         Return copy
     End Function
 
-    Public Sub Load(settings As IBindableObject)
+    Public Sub Load(settings As IBindableObject) Implements IBindableObject.Load
 
         Dim load_settings = TryCast(settings, TimingViewSettings)
 

@@ -10,6 +10,11 @@ Public Class UpdateBlastColorCommand
     Private _NewColor As Color
     Private _PreviousColor As Color
 
+    Public Sub New(blast As Blast, newColor As Color)
+        _Blast = blast
+        _NewColor = newColor
+    End Sub
+
 
     Public Overrides ReadOnly Property CommandName As String
         Get

@@ -10,6 +10,11 @@ Public Class UpdateBlastVisibilityCommand
     Private _NewVisibility As Boolean
     Private _PreviousVisibility As Boolean
 
+    Public Sub New(blast As Blast, newVisibility As Boolean)
+        _Blast = blast
+        _NewVisibility = newVisibility
+    End Sub
+
 
     Public Overrides ReadOnly Property CommandName As String
         Get

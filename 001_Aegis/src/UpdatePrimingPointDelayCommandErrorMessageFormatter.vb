@@ -5,7 +5,7 @@
 Public Class UpdatePrimingPointDelayCommandErrorMessageFormatter
     Implements UUBase.Commands.IErrorCodeMessageFormatter
 
-    Public ReadOnly Property ErrorCodeType() As Type
+    Public ReadOnly Property ErrorCodeType() As Type Implements UUBase.Commands.IErrorCodeMessageFormatter.ErrorCodeType
         Get
             Return GetType(UUBase.AbstractUndoableCommand.ErrorCodes)
         End Get

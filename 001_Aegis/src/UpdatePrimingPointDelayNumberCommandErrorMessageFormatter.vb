@@ -9,7 +9,7 @@ Public Class UpdatePrimingPointDelayNumberCommandErrorMessageFormatter
     ''' </summary>
     Private ReadOnly m_applies_to_multiple_priming_points As Boolean
 
-    Public ReadOnly Property ErrorCodeType() As Type
+    Public ReadOnly Property ErrorCodeType() As Type Implements UUBase.Commands.IErrorCodeMessageFormatter.ErrorCodeType
         Get
             Return GetType(UUBase.AbstractUndoableCommand.ErrorCodes)
         End Get

@@ -6,7 +6,7 @@ Imports Aegis.Commands.PrimingPoints
 Public Class UpdatePrimingPointDetonatorCommandErrorMessageFormatter
     Implements UUBase.Commands.IErrorCodeMessageFormatter
 
-    Public ReadOnly Property ErrorCodeType() As Type
+    Public ReadOnly Property ErrorCodeType() As Type Implements UUBase.Commands.IErrorCodeMessageFormatter.ErrorCodeType
         Get
             Return GetType(UpdatePrimingPointDetonatorCommand.Errors)
         End Get

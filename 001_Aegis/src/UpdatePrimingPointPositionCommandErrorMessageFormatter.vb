@@ -16,7 +16,7 @@ Public Class UpdatePrimingPointPositionCommandErrorMessageFormatter
         End Get
     End Property
 
-    Public ReadOnly Property ErrorCodeType() As Type
+    Public ReadOnly Property ErrorCodeType() As Type Implements UUBase.Commands.IErrorCodeMessageFormatter.ErrorCodeType
         Get
             Return GetType(UpdatePrimingPointPositionCommand.Errors)
         End Get

@@ -7,7 +7,7 @@ Imports Aegis.Commands.PrimingPoints
 Public Class UpdatePrimingPointPrimerCommandErrorMessageFormatter
     Implements UUBase.Commands.IErrorCodeMessageFormatter
 
-    Public ReadOnly Property ErrorCodeType() As Type
+    Public ReadOnly Property ErrorCodeType() As Type Implements UUBase.Commands.IErrorCodeMessageFormatter.ErrorCodeType
         Get
             Return GetType(UpdatePrimingPointPrimerCommand.Errors)
         End Get

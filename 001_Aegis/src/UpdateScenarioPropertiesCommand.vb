@@ -7,6 +7,10 @@ Public Class UpdateScenarioPropertiesCommand
     Private ReadOnly scenario As Scenario
     Private owningProject As Project
 
+    Public Sub New(scenario As Scenario)
+        Me.scenario = scenario
+    End Sub
+
     Public Property UpdatedScenarioName As String
     Public Property UpdatedScenarioComments As String
     Public Property UpdatedVariables As ICollection(Of CustomVariable)
@@ -105,6 +109,12 @@ Public Class UpdateScenarioPropertiesCommand
 
     Public Class ErrorMessageFormatter
         Implements UUBase.Commands.IErrorCodeMessageFormatter
+
+        Public ReadOnly Property ErrorCodeType As Type Implements UUBase.Commands.IErrorCodeMessageFormatter.ErrorCodeType
+            Get
+                Return GetType(ErrorCodes)
+            End Get
+        End Property
 
         Public Function GetErrorString(ByVal errorCode As [Enum]) As String Implements UUBase.Commands.IErrorCodeMessageFormatter.GetErrorString
             Dim errorMessage As String

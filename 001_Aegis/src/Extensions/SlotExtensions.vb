@@ -84,7 +84,7 @@ Namespace Extensions
         ''' </summary>
         <Extension()>
         Public Function GetAverageSlotHoleAngle(slot As Slot, ring_entity As RingEntity,
-                                            angleWith As HoleExtensions.AngleWith) As Double
+                                            angleWith As UUBase.Common.Core.HoleExtensions.AngleWith) As Double
             ' Missing or empty input gives NaN rather than an exception, so callers must test the
             ' result with Double.IsNaN.
             If slot Is Nothing OrElse slot.Holes Is Nothing OrElse slot.Holes.Count = 0 Then Return Double.NaN
@@ -95,9 +95,9 @@ Namespace Extensions
 
             Dim average_point As Point3 = Nothing
 
-            If angleWith = HoleExtensions.AngleWith.Toe Then
+            If angleWith = UUBase.Common.Core.HoleExtensions.AngleWith.Toe Then
                 average_point = slot.GetAverageToeCoordinate()
-            ElseIf angleWith = HoleExtensions.AngleWith.Collar Then
+            ElseIf angleWith = UUBase.Common.Core.HoleExtensions.AngleWith.Collar Then
                 average_point = slot.GetAverageCollarCoordinate()
             Else
                 Return Double.NaN

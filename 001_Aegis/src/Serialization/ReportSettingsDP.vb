@@ -4,6 +4,14 @@ Partial Public Class ReportSettingsDP
  Public Property RemoteDrillingSettings As RemoteDrillingSettingsDP
  Public Property ExplosiveIconSettings As IconMappingSettingsDP
 
+ Public Sub New()
+ End Sub
+
+ Public Sub New(item As ReportSettings)
+  RemoteDrillingSettings = RemoteDrillingSettingsDP.GetDataPackage(item.RemoteDrillingSettings)
+  ExplosiveIconSettings = IconMappingSettingsDP.GetDataPackage(item.ExplosiveIconSettings)
+ End Sub
+
  ' DataPackage Synchronization Functions
  '  Used to convert full objects to serializable data packages (at save time) and back (at load time)
  '  The default implementation has pass-through behavior.  

@@ -15,6 +15,20 @@ Namespace Serialization
 		Public Property StyleRingMarker As RingMarkerLineDisplaySettings.StyleRingMarkers
 		Public Property ShowRingMarkerLines As Boolean
 
+		Public Sub New()
+		End Sub
+
+		Public Sub New(item As RingMarkerLineDisplaySettings)
+			UseFixedRingMarkerLength = item.MarkerLineType
+			FixedRingMarkerLineLength = item.FixedRingMarkerLineLength
+			DefaultRingStyle = UUBase.Serialization.LineStyle2DP.GetDataPackage(item.DefaultRingStyle)
+			EditedRingStyle = UUBase.Serialization.LineStyle2DP.GetDataPackage(item.EditedRingStyle)
+			SurveyedRingStyle = UUBase.Serialization.LineStyle2DP.GetDataPackage(item.SurveyedRingStyle)
+			AutomaticRingStyle = UUBase.Serialization.LineStyle2DP.GetDataPackage(item.AutomaticRingStyle)
+			StyleRingMarker = item.StyleRingMarker
+			ShowRingMarkerLines = item.ShowRingMarkerLines
+		End Sub
+
 		''' <summary>
 		''' The constructor that takes the settings object does the copying, so a new property must
 		''' be added there as well as in LoadFromDataPackage.

@@ -101,6 +101,15 @@ Partial Public Class LongSectionViewDisplaySettingsDP
     ''' </summary>
     Public Property GridOverlayToDisplay As Integer
 
+    Public Sub New()
+    End Sub
+
+    Public Sub New(p As LongSectionViewDisplaySettings)
+        RingMarkerLineSettings = RingMarkerLineDisplaySettingsDP.GetDataPackage(p.RingMarkerLineSettings)
+        BurdenCircleOverlayDisplaySettings = CircleOverlayDisplaySettingsDP.GetDataPackage(p.BurdenCircleOverlayDisplaySettings)
+        GridOverlayToDisplay = p.GridOverlayToDisplay
+    End Sub
+
     Public Shared Function GetDataPackage(ByVal p As LongSectionViewDisplaySettings) As LongSectionViewDisplaySettingsDP
         Return New LongSectionViewDisplaySettingsDP(p)
     End Function

@@ -15,6 +15,11 @@ Namespace k
             Return String.Empty
         End Function
 
+        ''' <summary>The table's hidden flags, asked for by offset: none is given back, so each is False.</summary>
+        Friend Shared Function awqb(offset As Integer) As Boolean
+            Return False
+        End Function
+
     End Class
 
 End Namespace

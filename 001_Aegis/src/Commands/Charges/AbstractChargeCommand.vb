@@ -19,8 +19,8 @@ Namespace Commands.Charges
         Protected ReadOnly NewValue As Double
 
         Protected _sourceRingset As RingSet
-        Protected _sourceScenario As Scenario
-        Protected _sourceProject As Project
+        Protected _sourceScenario As Aegis.Scenario
+        Protected _sourceProject As Aegis.Project
         Protected _ringEntityBackup As RingEntityBackup
 
         Public Sub New(charges As List(Of Charge), ringEntity As RingEntity, Optional newValue As Double = Double.NaN, Optional updateToExactValue As Boolean = False, Optional minimumValue As Double = Double.NaN)

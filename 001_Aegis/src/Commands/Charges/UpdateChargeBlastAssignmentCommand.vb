@@ -15,8 +15,8 @@ Public Class UpdateChargeBlastAssignmentCommand
     Private _newBlast As Blast
     Private _chargesCollection As List(Of Charge)
     Protected _cachedCharges As Dictionary(Of Charge, Integer)
-    Private _targetScenario As Scenario
-    Public Sub New(ByVal charges As List(Of Charge), ByVal blast As Blast, targetScenario As Scenario)
+    Private _targetScenario As Aegis.Scenario
+    Public Sub New(ByVal charges As List(Of Charge), ByVal blast As Blast, targetScenario As Aegis.Scenario)
         MyBase.New()
         _chargesCollection = charges
         _newBlast = blast

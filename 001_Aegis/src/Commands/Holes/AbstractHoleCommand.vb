@@ -20,6 +20,41 @@ Namespace Commands.Holes
 		Protected _MinimumHoleDiameter As Double
 		Protected _MinimumHoleLength As Double
 		Protected _MaximumHoleLength As Double
+		Public Enum Errors
+			None
+			NoHole
+			NoRing
+			NoRingSet
+			NoPlane
+			NoRingGenerator
+			NoPivotRegion
+			NoPivotingRegion
+			NoNextHole
+			NoPrevHole
+			NoDrill
+			NoReferenceLine
+			ResultingChangeIsSmallerThanMinimumHoleDiameter
+			InBlast
+			Surveyed
+			Locked
+		End Enum
+
+		''' <summary>
+		''' The hole and its ring; the limits come from the ring set's drill rig when it has one
+		''' (its smallest hole diameter and its longest hole).
+		''' </summary>
+		Protected Sub New(hole As Hole, ringEntity As RingEntity)
+			Me.Hole = hole
+			Me.RingEntity = ringEntity
+			Dim drill = ringEntity?.RingSet?.Drill
+			If drill IsNot Nothing Then
+				If drill.AvailableHoleDiameters IsNot Nothing AndAlso drill.AvailableHoleDiameters.Count > 0 Then
+					_MinimumHoleDiameter = drill.AvailableHoleDiameters.Min(Function(d) d.HoleDiameter)
+				End If
+				_MaximumHoleLength = drill.MaximumHoleLength
+			End If
+		End Sub
+
 		Protected MustOverride ReadOnly Property OperationRequiresReload As Boolean
 		Public MustOverride ReadOnly Property CommandName As String Implements IUndoableCommand.CommandName
 		Public MustOverride Function CanExecute() As Boolean Implements IUndoableCommand.CanExecute
@@ -264,7 +299,7 @@ Namespace Commands.Holes
 						Dim tempPC As List(Of PrimingPoint) = _cachedPrimers(temp)
 						If tempPC.Count > 0 Then
 							Dim tempP As Integer = tempPC.Count - 1
-							For k = 0 To tempP
+							For k As Integer = 0 To tempP
 								Dim tempPRef As PrimingPoint = tempPC(k)
 								temp.primingPoints.Add(tempPRef)
 								' Primer k of cached charge i takes its relative position from

@@ -15,11 +15,20 @@ Public Class AddChargeToHoleCommand
 
 
     Protected ReadOnly DistanceAlongHole As Double
-    Protected ReadOnly Location As Common.Math.Geometry.Point3
-    Protected ReadOnly Hole As Common.Core.Hole
+    Protected ReadOnly Location As UUBase.Common.Math.Geometry.Point3
+    Protected ReadOnly Hole As UUBase.Common.Core.Hole
 
     Protected ReadOnly RingEntity As RingEntity
     Public ReadOnly MinimumValue As Double
+
+    ''' <summary>A charge added to the hole at the point given, if that stretch of the hole is free.</summary>
+    Public Sub New(ringEntity As RingEntity, hole As UUBase.Common.Core.Hole, location As UUBase.Common.Math.Geometry.Point3, Optional minimumValue As Double = 0)
+        Me.RingEntity = ringEntity
+        Me.Hole = hole
+        Me.Location = location
+        Me.MinimumValue = minimumValue
+        Me.DistanceAlongHole = If(hole Is Nothing OrElse location Is Nothing, Double.NaN, hole.getCompInHole(location))
+    End Sub
 
     ' Sectioning Variables
     Private ToDistance As Double
@@ -41,15 +50,15 @@ Public Class AddChargeToHoleCommand
                         ' "To Length"
                         FromDistance = Hole.length
                     Case Else
-                        Dim TL As Common.Core.Charge = Nothing
+                        Dim TL As UUBase.Common.Core.Charge = Nothing
 
                         ' ***         Find limits covered by our current charges
                         ' TL = Previous Limit
                         ' FND = Next Limit
-                        Dim FND As Common.Core.Charge = Nothing
+                        Dim FND As UUBase.Common.Core.Charge = Nothing
                         ' Charges that span the point fall into neither branch, so they limit
                         ' neither side.
-                        For Each Item As Common.Core.Charge In Hole.Charges
+                        For Each Item As UUBase.Common.Core.Charge In Hole.Charges
                             ' IF we are ABOVE (lower) of our insertion point, then check
                             If Item.To < DistanceAlongHole Then
                                 If TL Is Nothing Then TL = Item
@@ -81,19 +90,19 @@ Public Class AddChargeToHoleCommand
             Case Else
                 ' &diams;       Add new charge
                 Dim CL = Hole.Polyline.CloneSection(ToDistance, FromDistance)
-                Dim NewCharge As New Common.Core.Charge(
+                Dim NewCharge As New UUBase.Common.Core.Charge(
                     CL,
                     RingEntity.LoadingParameters.Explosive,
                     Math.Min(Hole.Radius, RingEntity.LoadingParameters.ChargeRadius))
 
                 ' &diams;       Backup current collection
-                Dim OLD As New List(Of Common.Core.Charge)(Hole.Charges)
+                Dim OLD As New List(Of UUBase.Common.Core.Charge)(Hole.Charges)
                 OLD.Add(NewCharge)
                 ' Clearing and refilling keeps the same Charges list object. Sorting after the
                 ' append keeps the charges in position order.
                 Hole.Charges.Clear()
                 Hole.Charges.AddRange(OLD)
-                Hole.Charges.Sort(New Common.Core.ChargePositionComparer())
+                Hole.Charges.Sort(New UUBase.Common.Core.ChargePositionComparer())
 
                 RingEntity.SelectedCharge = Nothing
 
@@ -120,7 +129,7 @@ Public Class AddChargeToHoleCommand
         If Double.IsNaN(DistanceAlongHole) OrElse Double.IsInfinity(DistanceAlongHole) Then Errors.Add(ErrorCodes.NO_VALID_DISTANCE)
 
         ' Check if there is already a charge anchor at the specified location
-        Dim ChargeAtPoint = Common.Core.HoleExtensions.GetChargeAtPoint(Hole, Location, False)
+        Dim ChargeAtPoint = UUBase.Common.Core.HoleExtensions.GetChargeAtPoint(Hole, Location, False)
         If (Not ChargeAtPoint Is Nothing) AndAlso (Not Errors.Contains(ErrorCodes.CONNECTOR_ALREADY_CONTAINS_CHARGE)) Then Errors.Add(ErrorCodes.CONNECTOR_ALREADY_CONTAINS_CHARGE)
 
         ' Is the current charge selection too small?

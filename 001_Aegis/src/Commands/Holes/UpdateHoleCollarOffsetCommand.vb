@@ -4,6 +4,14 @@ Imports UUBase.Common.Core
 Namespace Commands.Holes
     Partial Public Class UpdateHoleCollarOffsetCommand : Inherits AbstractHoleCommand
 
+        Private ReadOnly _value As Double
+
+        Public Sub New(hole As Hole, ringEntity As RingEntity, value As Double)
+            MyBase.New(hole, ringEntity)
+            _value = value
+        End Sub
+
+
         ''' <summary>
         ''' Returns True because the collar offset is changed and the view must reload; only the
         ''' comment command returns False.
@@ -30,7 +38,7 @@ Namespace Commands.Holes
         End Sub
 
         Public Overrides Function CanExecute() As Boolean
-            Return GetErrorCode() = Errors.None
+            Return GetErrorCode().Equals(Errors.None)
         End Function
 
         ''' <summary>

@@ -3,6 +3,16 @@ Imports UUBase.Common.Core
 
 Namespace Commands.Holes
     Partial Public Class UpdateHoleCollarSpacingNextCommand : Inherits AbstractHoleCommand
+
+        Private ReadOnly _nextHole As Hole
+        Private ReadOnly _desiredSpacing As Double
+
+        Public Sub New(hole As Hole, ringEntity As RingEntity, nextHole As Hole, desiredSpacing As Double)
+            MyBase.New(hole, ringEntity)
+            _nextHole = nextHole
+            _desiredSpacing = desiredSpacing
+        End Sub
+
         Protected Overrides ReadOnly Property OperationRequiresReload As Boolean
             Get
                 Return True
@@ -27,7 +37,7 @@ Namespace Commands.Holes
         End Sub
 
         Public Overrides Function CanExecute() As Boolean
-            Return GetErrorCode() = Errors.None
+            Return GetErrorCode().Equals(Errors.None)
         End Function
 
         Public Overrides Function GetErrorCode() As [Enum]

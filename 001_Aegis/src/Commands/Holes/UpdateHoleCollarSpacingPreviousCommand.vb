@@ -4,6 +4,16 @@ Imports UUBase.Common.Core
 Namespace Commands.Holes
     Partial Public Class UpdateHoleCollarSpacingPreviousCommand : Inherits AbstractHoleCommand
 
+        Private ReadOnly _prevHole As Hole
+        Private ReadOnly _desiredSpacing As Double
+
+        Public Sub New(hole As Hole, ringEntity As RingEntity, previousHole As Hole, desiredSpacing As Double)
+            MyBase.New(hole, ringEntity)
+            _prevHole = previousHole
+            _desiredSpacing = desiredSpacing
+        End Sub
+
+
         Protected Overrides ReadOnly Property OperationRequiresReload As Boolean
             Get
                 Return True
@@ -28,7 +38,7 @@ Namespace Commands.Holes
         End Sub
 
         Public Overrides Function CanExecute() As Boolean
-            Return GetErrorCode() = Errors.None
+            Return GetErrorCode().Equals(Errors.None)
         End Function
 
         ''' <summary>

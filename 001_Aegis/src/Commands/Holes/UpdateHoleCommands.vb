@@ -11,6 +11,14 @@ Namespace Commands.Holes
     Partial Public Class UpdateHoleNameCommand
         Inherits AbstractHoleCommand
 
+
+        Private ReadOnly NewID As String
+
+        Public Sub New(hole As Hole, ringEntity As RingEntity, newID As String)
+            MyBase.New(hole, ringEntity)
+            Me.NewID = newID
+        End Sub
+
 #Region " Command Path "
 
         Public Overrides ReadOnly Property CommandName() As String
@@ -66,6 +74,14 @@ Namespace Commands.Holes
     Partial Public Class UpdateHoleRotationCommand
         Inherits AbstractHoleCommand
 
+
+        Private ReadOnly NewRotation As Double
+
+        Public Sub New(hole As Hole, ringEntity As RingEntity, newRotation As Double)
+            MyBase.New(hole, ringEntity)
+            Me.NewRotation = newRotation
+        End Sub
+
 #Region " Command Path "
 
         Protected Overrides ReadOnly Property OperationRequiresReload() As Boolean
@@ -118,6 +134,14 @@ Namespace Commands.Holes
 
     Partial Public Class UpdateHoleTiltCommand
         Inherits AbstractHoleCommand
+
+
+        Private ReadOnly NewTilt As Double
+
+        Public Sub New(hole As Hole, ringEntity As RingEntity, newTilt As Double)
+            MyBase.New(hole, ringEntity)
+            Me.NewTilt = newTilt
+        End Sub
 
 #Region " Command Path "
 
@@ -172,6 +196,14 @@ Namespace Commands.Holes
         Inherits AbstractHoleCommand
 
 
+
+        Private ReadOnly NewToeOffset As Double
+
+        Public Sub New(hole As Hole, ringEntity As RingEntity, newToeOffset As Double)
+            MyBase.New(hole, ringEntity)
+            Me.NewToeOffset = newToeOffset
+        End Sub
+
 #Region " Command Path "
 
         Protected Overrides ReadOnly Property OperationRequiresReload() As Boolean
@@ -224,6 +256,16 @@ Namespace Commands.Holes
     Partial Public Class UpdateHoleToeSpacingNextCommand
         Inherits AbstractHoleCommand
 
+
+
+        Private ReadOnly NextHole As Hole
+        Private ReadOnly DistanceToNextHole As Double
+
+        Public Sub New(hole As Hole, ringEntity As RingEntity, nextHole As Hole, distanceToNextHole As Double)
+            MyBase.New(hole, ringEntity)
+            Me.NextHole = nextHole
+            Me.DistanceToNextHole = distanceToNextHole
+        End Sub
 
         Protected Overrides ReadOnly Property OperationRequiresReload() As Boolean
             Get
@@ -283,6 +325,16 @@ Namespace Commands.Holes
     Partial Public Class UpdateHoleToeSpacingPreviousCommand
         Inherits AbstractHoleCommand
 
+
+
+        Private ReadOnly PreviousHole As Hole
+        Private ReadOnly DistanceToPreviousHole As Double
+
+        Public Sub New(hole As Hole, ringEntity As RingEntity, previousHole As Hole, distanceToPreviousHole As Double)
+            MyBase.New(hole, ringEntity)
+            Me.PreviousHole = previousHole
+            Me.DistanceToPreviousHole = distanceToPreviousHole
+        End Sub
 
         Protected Overrides ReadOnly Property OperationRequiresReload() As Boolean
             Get

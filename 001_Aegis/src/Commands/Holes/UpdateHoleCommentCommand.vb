@@ -1,6 +1,14 @@
 Namespace Commands.Holes
     Partial Public Class UpdateHoleCommentCommand : Inherits AbstractHoleCommand
 
+        Private ReadOnly _cmt As String
+
+        Public Sub New(hole As Hole, ringEntity As RingEntity, comment As String)
+            MyBase.New(hole, ringEntity)
+            _cmt = comment
+        End Sub
+
+
         ''' <summary>
         ''' A comment is text, not geometry, so no reload is requested.
         ''' </summary>
@@ -24,7 +32,7 @@ Namespace Commands.Holes
         End Sub
 
         Public Overrides Function CanExecute() As Boolean
-            Return GetErrorCode() = Errors.None
+            Return GetErrorCode().Equals(Errors.None)
         End Function
 
         ''' <summary>

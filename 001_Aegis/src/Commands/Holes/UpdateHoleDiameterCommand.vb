@@ -4,6 +4,14 @@ Imports UUBase.Common.Core
 Namespace Commands.Holes
     Partial Public Class UpdateHoleDiameterCommand : Inherits AbstractHoleCommand
 
+        Private ReadOnly _desiredDiameter As Double
+
+        Public Sub New(hole As Hole, ringEntity As RingEntity, desiredDiameter As Double)
+            MyBase.New(hole, ringEntity)
+            _desiredDiameter = desiredDiameter
+        End Sub
+
+
         Protected Overrides ReadOnly Property OperationRequiresReload As Boolean
             Get
                 Return True
@@ -26,7 +34,7 @@ Namespace Commands.Holes
         End Sub
 
         Public Overrides Function CanExecute() As Boolean
-            Return GetErrorCode() = Errors.None
+            Return GetErrorCode().Equals(Errors.None)
         End Function
 
         Public Overrides Function GetErrorCode() As [Enum]

@@ -51,6 +51,10 @@ Partial Public Class DeletePrimingPointsCommand
         _ringEntity.notifyGeometryChange()
     End Sub
 
+    Public Sub Redo() Implements IUndoableCommand.Redo
+        Execute()
+    End Sub
+
 #Region "Executing"
     Public Enum Errors
         None

@@ -256,16 +256,16 @@ Namespace Commands.RingEntityList
             Throw New NotImplementedException()
         End Sub
 
-        Public Function CanExecute() As Boolean
+        Public Function CanExecute() As Boolean Implements IUndoableCommand.CanExecute
             ' Errors.None is 0, so any other code makes the command invalid.
-            Return CInt(Me.GetErrorCode()) = Errors.None
+            Return Convert.ToInt32(Me.GetErrorCode()) = Errors.None
         End Function
 
         ''' <summary>
         ''' The checks run in this order, so an empty selection is reported ahead of a missing ring
         ''' set or a priming violation.
         ''' </summary>
-        Public Overloads Function GetErrorCode() As [Enum]
+        Public Overloads Function GetErrorCode() As [Enum] Implements IUndoableCommand.GetErrorCode
             If Me.selectedRings Is Nothing OrElse Me.selectedRings.Count = 0 Then
                 Return Errors.NoRingsSelected
             End If

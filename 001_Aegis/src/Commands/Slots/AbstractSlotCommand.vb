@@ -17,6 +17,11 @@ Namespace Commands.Slots
         Protected _cachedHoles As List(Of Hole)
         Protected _cachedSlot As Slot
 
+        Protected Sub New(slot As Slot, ringEntity As RingEntity)
+            Me.Slot = slot
+            Me.RingEntity = ringEntity
+        End Sub
+
         Public MustOverride ReadOnly Property CommandName As String Implements IUndoableCommand.CommandName
 
         Public MustOverride Function CanExecute() As Boolean Implements IUndoableCommand.CanExecute

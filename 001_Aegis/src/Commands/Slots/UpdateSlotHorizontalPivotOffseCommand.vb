@@ -11,6 +11,22 @@ Namespace Commands.Slots
     Partial Public Class UpdateSlotHorizontalPivotOffseCommand
         Inherits AbstractSlotCommand
 
+        Public Enum Errors
+            None
+            NoSlot
+            NoRing
+            InBlast
+            SlotNotAPartOfRing
+        End Enum
+
+        Private ReadOnly NewHorizontalPivotOffset As Double
+
+        ''' <summary>The slot's pivot moved sideways by the offset given.</summary>
+        Public Sub New(slot As Slot, ringEntity As RingEntity, offset As Double)
+            MyBase.New(slot, ringEntity)
+            NewHorizontalPivotOffset = offset
+        End Sub
+
 
 #Region " Command Path "
 

@@ -5,7 +5,18 @@ Imports UUBase.RingGeneration
 Namespace Commands.Slots
 Public Class UpdateSlotRotationCommand
     Inherits AbstractSlotCommand
-    Private Enum Errors
+    Private ReadOnly SingleSideGoal As Double
+
+    ''' <summary>Set when the slot could not be placed (no drift floor found): the command is refused from then on.</summary>
+    Public Property UnexpectedUIAborted As Boolean
+
+    ''' <summary>The slot turned to the angle given.</summary>
+    Public Sub New(slot As Slot, ringEntity As RingEntity, angle As Double)
+        MyBase.New(slot, ringEntity)
+        SingleSideGoal = angle
+    End Sub
+
+    Public Enum Errors
         None
 
         NoSlot

@@ -127,7 +127,7 @@ Namespace Settings.New_Project_Settings.Misc._Settings_Objects.PointRenderSettin
 #Region "Load"
 
         <MethodImpl(MethodImplOptions.NoInlining)>
-        Public Sub Load(settings As IBindableObject)
+        Public Sub Load(settings As IBindableObject) Implements IBindableObject.Load
 
             ' Input that is Nothing or of another type is ignored without any change or event.
             Dim s As AnnotatedPointDisplaySettings = TryCast(settings, AnnotatedPointDisplaySettings)

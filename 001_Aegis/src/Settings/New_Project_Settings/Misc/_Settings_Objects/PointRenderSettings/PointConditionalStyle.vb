@@ -82,7 +82,7 @@ Namespace Settings.New_Project_Settings.Misc._Settings_Objects.PointRenderSettin
             If handler IsNot Nothing Then handler(Me, New PropertyChangedEventArgs(propertyName))
         End Sub
 
-        Public Event PropertyChanged As PropertyChangedEventHandler
+        Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
         ''' <summary>
         ''' Style is loaded in place, not replaced, so this instance must already hold one. A source

@@ -68,7 +68,7 @@ Public Class PolylineConditionalStyle
         }
     End Function
 
-    Public Event PropertyChanged As PropertyChangedEventHandler
+    Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
     ''' <summary>
     ''' Stores the value and raises PropertyChanged only when Object.Equals finds it different, and
