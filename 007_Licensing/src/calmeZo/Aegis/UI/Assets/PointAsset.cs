@@ -60,6 +60,37 @@ namespace calmeZo.Aegis.UI.Assets
 
         #endregion
 
+        /// <summary>
+        /// A point read from a file: its name, position, the file and the group it goes in. It gets
+        /// a new identity, no tags, shows, takes the import time and the default report style.
+        /// </summary>
+        public PointAsset(string name, double pointX, double pointY, double pointZ, string sourceFile, string groupName)
+            : this(name, pointX, pointY, pointZ, groupName, Color.Empty, true, new List<string>(), Guid.NewGuid(),
+                   sourceFile, DateTime.Now, new PointStyle())
+        {
+        }
+
+        /// <summary>
+        /// Every stored value, as a data package gives them back.
+        /// </summary>
+        public PointAsset(string name, double pointX, double pointY, double pointZ, string groupName, Color color,
+                          bool visible, List<string> descriptiveTags, Guid id, string sourceFile, DateTime importDate,
+                          PointStyle reportDisplayStyle)
+        {
+            Id = id;
+            this.name = name;
+            PointX = pointX;
+            PointY = pointY;
+            PointZ = pointZ;
+            this.groupName = groupName;
+            this.color = color;
+            this.visible = visible;
+            this.descriptiveTags = descriptiveTags;
+            this.sourceFile = sourceFile;
+            this.importDate = importDate;
+            this.reportDisplayStyle = reportDisplayStyle;
+        }
+
         #region property notification methods
 
         public event PropertyChangedEventHandler PropertyChanged;
@@ -126,6 +157,15 @@ namespace calmeZo.Aegis.UI.Assets
             return PointAssetDataPackage.LoadFromDataPackage(
                 PointAssetDataPackage.GetDataPackage(this)
             );
+        }
+
+        /// <summary>
+        /// Clone under the name the point properties view calls it by; both of its forms make the
+        /// same full copy.
+        /// </summary>
+        public PointAsset AClone(bool forReport = false)
+        {
+            return Clone();
         }
 
         /// <summary>

@@ -35,6 +35,26 @@ namespace calmeZo.Aegis.UI.Assets
         [MethodImpl(MethodImplOptions.NoInlining)]
         public PointAssetDataPackage() { }
 
+        /// <summary>
+        /// Copies the asset's stored values. The import date is written as universal time, which
+        /// LoadFromDataPackage turns back into local time.
+        /// </summary>
+        public PointAssetDataPackage(PointAsset asset)
+        {
+            Id = asset.Id;
+            PointX = asset.PointX;
+            PointY = asset.PointY;
+            PointZ = asset.PointZ;
+            DescriptiveTags = new List<string>(asset.DescriptiveTags);
+            Name = asset.Name;
+            GroupName = asset.GroupName;
+            Color = asset.Color;
+            Visible = asset.Visible;
+            SourceFile = asset.SourceFile;
+            ImportDate = asset.ImportDate.ToUniversalTime().ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture);
+            ReportStyle = PointStyleDP.GetDataPackage(asset.ReportDisplayStyle);
+        }
+
         [MethodImpl(MethodImplOptions.NoInlining)]
         public static PointAssetDataPackage GetDataPackage(PointAsset asset)
         {

@@ -1,4 +1,4 @@
-using calmeZo.GlobalResources;
+using Localizable = calmeZo.GlobalResources.Localizable;
 using calmeZo.UI.Controls.Buttons;
 using calmeZo.UI.Controls.Dialogs;
 using calmeZo.UI.Controls.Modules;
@@ -24,10 +24,11 @@ namespace calmeZo.Aegis.UI.Dialogs
                     Localizable.Dialogs.str_DoYouWantToContinueWithReadOnlyAegis,
                 Localizable.Dialogs.str_ReadOnlyAutomaticallyOnStartup,
                 false,
+                new[] {
                 (DialogResult.Cancel, Localizable.Dialogs.str_Cancel),
                 (DialogResult.Ignore, Localizable.Dialogs.str_Continue),
                 (DialogResult.Abort, Localizable.Dialogs.str_Exit)
-                );
+                });
         }
 
         /// <summary>
@@ -47,7 +48,7 @@ namespace calmeZo.Aegis.UI.Dialogs
                     parent,
                     Localizable.Dialogs.str_Warning,
                     Localizable.Dialogs.str_LicensesHaveExpiredAegisNeedsToRenewYourLicensesBeforeContinuing,
-                    MessageType.Information,
+                    MessageType.Info,
                     buttons,
                     CustomMessageBox.CloseFunction(),
                     null,

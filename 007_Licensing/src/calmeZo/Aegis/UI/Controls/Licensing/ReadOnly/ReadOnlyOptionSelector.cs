@@ -1,5 +1,5 @@
 using App.Resources2;
-using calmeZo.GlobalResources;
+using Localizable = calmeZo.GlobalResources.Localizable;
 using System;
 using System.ComponentModel;
 using System.Drawing;
@@ -71,6 +71,7 @@ namespace calmeZo.Aegis.UI.Controls.Licensing.ReadOnly
             OptionButton.FlatAppearance.BorderSize = 0;
             OptionButton.Name = EmbeddedStringLoader.LookupString(60);
             OptionButton.UseVisualStyleBackColor = false;
+            OptionButton.Click += OptionButton_Click;
             // 
             // RadioButtonOption
             // 
@@ -79,6 +80,7 @@ namespace calmeZo.Aegis.UI.Controls.Licensing.ReadOnly
             RadioButtonOption.ForeColor = SystemColors.ControlText;
             RadioButtonOption.Name = EmbeddedStringLoader.LookupString(64);
             RadioButtonOption.UseVisualStyleBackColor = false;
+            RadioButtonOption.Click += RadioButtonOption_Click;
             // 
             // ReadOnlyOptionSelector
             // 

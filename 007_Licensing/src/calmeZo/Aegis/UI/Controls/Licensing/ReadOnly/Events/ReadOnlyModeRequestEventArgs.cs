@@ -9,5 +9,10 @@ namespace calmeZo.Aegis.UI.Controls.Licensing.ReadOnly.Events
         /// for "automatically on startup".
         /// </summary>
         public bool ReadOnlyModeByDefault { get; private set; }
+
+        public ReadOnlyModeRequestEventArgs(bool readOnlyModeByDefault)
+        {
+            ReadOnlyModeByDefault = readOnlyModeByDefault;
+        }
     }
 }
