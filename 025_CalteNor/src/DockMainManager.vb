@@ -26,6 +26,21 @@ Public Class DockMainManager
             e.Bar.RecalcSize()
         End If
     End Sub
+    ''' <summary>
+    ''' The last manager made is the shared one that the picker buttons register their popups with.
+    ''' </summary>
+    Public Sub New()
+        MyBase.New()
+        _dockItems = New Dictionary(Of String, DockContainerItem)
+        instance = Me
+    End Sub
+
+    Public Sub New(ByVal container As IContainer)
+        MyBase.New(container)
+        _dockItems = New Dictionary(Of String, DockContainerItem)
+        instance = Me
+    End Sub
+
     Public Shared ReadOnly Property SharedInstance() As DotNetBarManager
         Get
             Return instance

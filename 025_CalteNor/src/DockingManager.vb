@@ -23,6 +23,16 @@ Public Class DockingManager
         LicenseManager.Validate(GetType(DockingManager))
     End Sub
 
+    Public Sub New()
+        MyBase.New()
+        AddHandler DockTabChange, AddressOf _DocumentBarActiveTabChanged
+    End Sub
+
+    Public Sub New(ByVal container As IContainer)
+        MyBase.New(container)
+        AddHandler DockTabChange, AddressOf _DocumentBarActiveTabChanged
+    End Sub
+
     Public Shadows Property EnableMdiFormDocking() As Boolean
         Get
             Return m_EnableMdiFormDocking
@@ -121,7 +131,7 @@ Public Class DockingManager
                 e.Bar.DockTabCloseButtonVisible = True
                 e.Bar.Stretch = True
                 e.Bar.Width = MinimumContainerSize.Width
-                e.Bar.Height = MinimumClientSize.Height
+                e.Bar.Height = MinimumContainerSize.Height
                 e.Bar.RecalcSize()
                 e.Bar.CanHide = True
                 e.Bar.SelectedDockContainerItem.CanClose = eDockContainerClose.No

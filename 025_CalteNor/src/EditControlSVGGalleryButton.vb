@@ -17,6 +17,22 @@ Public Class EditControlSVGGalleryButton
   Private svg_library_folder As String
   Private ImportButton As ButtonItem
 
+  ''' <summary>
+  ''' The column hands its icons and their library folder in through EditorParams. A click on the
+  ''' button drops down the gallery of the icons and the entry that imports more.
+  ''' </summary>
+  Public Sub New(ByVal arguments As SVGGalleryButtonInputArguments)
+    svg_library_folder = arguments.SaveLocation
+    InstalledSVGIcons = New GalleryGroup() With {.Name = "InstalledSVGIcons"}
+    container = New GalleryContainer()
+    ImportButton = New ButtonItem() With {.Text = My.Resources.str_Import_SVG_Icon}
+    AddHandler ImportButton.Click, Sub() ImportSVG()
+    SubItems.Add(container)
+    SubItems.Add(ImportButton)
+    AutoExpandOnClick = True
+    AddSVGIcons(arguments.Icons)
+  End Sub
+
   Public Overrides Property Text() As String
     Get
       Return "Browse..."

@@ -151,7 +151,7 @@ Public Class LineCapItem
         Next
 
         Me.Text = If(Me.IsStartCap, My.Resources.Strings.str_Start_Line_Cap, My.Resources.Strings.str_End_Line_Cap)
-        Me.Image = If(Me.IsStartCap, resources.start_cap_16x16, resources.end_cap_16x16)
+        Me.Image = If(Me.IsStartCap, My.Resources.start_cap_16x16, My.Resources.end_cap_16x16)
     End Sub
     Public Function LineCapImage(ByVal line_cap As LineCap, ByVal width As Integer, ByVal height As Integer) As Image
         Dim bmp As New Bitmap(width, height)
@@ -214,6 +214,18 @@ Public Class SVGGalleryButtonItem
     ''' This read-only auto property can be assigned only inside this class's constructor.
     ''' </summary>
     Public ReadOnly Property SVGStamp As SVGStamp
+
+    ''' <summary>
+    ''' The gallery entry of one stamp, shown by its symbol drawn in black.
+    ''' </summary>
+    Public Sub New(ByVal stamp As SVGStamp)
+        Me.SVGStamp = stamp
+        Dim icon As New Bitmap(24, 24)
+        Using g As Graphics = Graphics.FromImage(icon)
+            stamp.Draw(g, New PointF(12, 12), Color.Black, 20)
+        End Using
+        Me.Image = icon
+    End Sub
 
 #End Region
 

@@ -1,7 +1,9 @@
 // Stand-in for the DevComponents library, written from its callers: labels, buttons and panels of DotNetBar.
 // Each derives from the matching Windows Forms control and does its work; styles only hold their values.
 using System;
+using System.Collections.Generic;
 using System.ComponentModel;
+using System.Linq;
 using System.Drawing;
 using System.Windows.Forms;
 
@@ -88,10 +90,54 @@ namespace DevComponents.DotNetBar
         public event EventHandler PopupOpen;
         public event EventHandler PopupClose;
 
+        private ButtonItem buttonItem;
+        /// <summary>The item behind the button: it decides whether the sub items pop up and takes its presses and keys.</summary>
+        internal ButtonItem ButtonItem => buttonItem ?? (buttonItem = CreateButtonItem());
+        protected virtual ButtonItem CreateButtonItem() { return new ButtonItem(); }
+
+        public new virtual void PerformClick() { base.PerformClick(); }
+
+        private Image restImage;
+        /// <summary>The image shown while the mouse is over the button.</summary>
+        public Image HoverImage { get; set; }
+
+        protected override void OnMouseEnter(EventArgs e)
+        {
+            if (HoverImage != null) { restImage = Image; Image = HoverImage; }
+            base.OnMouseEnter(e);
+        }
+
+        protected override void OnMouseLeave(EventArgs e)
+        {
+            if (HoverImage != null && Image == HoverImage) Image = restImage;
+            base.OnMouseLeave(e);
+        }
+
+        /// <summary>The width of the expand part at the right of a button with sub items: a click there drops them down.</summary>
+        private const int ExpandPartWidth = 12;
+        private bool pressedOnExpandPart;
+
         protected override void OnClick(EventArgs e)
         {
-            if (SubItems.Count > 0 && (AutoExpandOnClick || SplitButton)) Expanded = true;
+            if (SubItems.Count > 0 && (AutoExpandOnClick || SplitButton || pressedOnExpandPart) && ButtonItem.CanShowPopup) Expanded = true;
+            pressedOnExpandPart = false;
             base.OnClick(e);
+        }
+
+        protected override void OnMouseDown(MouseEventArgs e)
+        {
+            pressedOnExpandPart = SubItems.Count > 0 && e.X >= Width - ExpandPartWidth;
+            base.OnMouseDown(e);
+            ButtonItem.ButtonMouseDown(e);
+        }
+
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            if (SubItems.Count == 0) return;
+            int x = Width - ExpandPartWidth / 2, y = Height / 2;
+            using (var b = new SolidBrush(Enabled ? ForeColor : SystemColors.GrayText))
+                e.Graphics.FillPolygon(b, new[] { new Point(x - 3, y - 1), new Point(x + 3, y - 1), new Point(x, y + 2) });
         }
     }
 
@@ -336,7 +382,7 @@ namespace DevComponents.DotNetBar.Controls
 
         /// <summary>Comma separated property names of the data items shown as the columns of the drop-down.</summary>
         public string DropDownColumns { get; set; } = "";
-        /// <summary>Comma separated headers of those columns.</summary>
+        /// <summary>Headers of those columns, one a line.</summary>
         public string DropDownColumnsHeaders { get; set; } = "";
         /// <summary>The tree that shows the data items in columns, once the data source is set with columns.</summary>
         public AdvTree.AdvTree MultiColumnDisplayControl { get; private set; }
@@ -351,7 +397,7 @@ namespace DevComponents.DotNetBar.Controls
             {
                 var tree = new AdvTree.AdvTree();
                 var names = DropDownColumns.Split(',');
-                var headers = (DropDownColumnsHeaders ?? "").Split(',');
+                var headers = (DropDownColumnsHeaders ?? "").Split(new[] { "\r\n", "\n" }, StringSplitOptions.None);
                 for (int i = 0; i < names.Length; i++)
                 {
                     var c = new AdvTree.ColumnHeader(i < headers.Length && headers[i].Trim() != "" ? headers[i].Trim() : names[i].Trim())
@@ -374,6 +420,59 @@ namespace DevComponents.DotNetBar.Controls
             }
             base.OnDataSourceChanged(e);
         }
+    }
+
+    /// <summary>A text box whose text is a list of tokens, the pieces between its separators. A token that leaves the
+    /// text raises RemovingToken first, which may keep it among the selected tokens.</summary>
+    public class TokenEditor : TextBoxX
+    {
+        private readonly List<EditToken> selectedTokens = new List<EditToken>();
+        private int maxHeightLines = 5;
+
+        public TokenEditor() { Multiline = true; }
+        public ElementStyle BackgroundStyle { get; } = new ElementStyle();
+        public List<EditToken> SelectedTokens => selectedTokens;
+
+        /// <summary>The most lines of tokens the editor grows to.</summary>
+        public int MaxHeightLines
+        {
+            get => maxHeightLines;
+            set { maxHeightLines = Math.Max(1, value); MaximumSize = new Size(0, maxHeightLines * Font.Height + 8); }
+        }
+
+        public event EventHandler<RemovingTokenEventArgs> RemovingToken;
+
+        /// <summary>The tokens of a text: its pieces between commas, semicolons and line breaks.</summary>
+        protected virtual IEnumerable<string> SplitTokens(string text) =>
+            (text ?? "").Split(new[] { ',', ';', '\r', '\n' }, StringSplitOptions.RemoveEmptyEntries).Select(t => t.Trim()).Where(t => t != "");
+
+        protected override void OnTextChanged(EventArgs e)
+        {
+            var values = SplitTokens(Text).Distinct().ToList();
+            foreach (var gone in selectedTokens.Where(t => !values.Contains(t.Value)).ToList())
+            {
+                var args = new RemovingTokenEventArgs(gone, eEventSource.Keyboard);
+                RemovingToken?.Invoke(this, args);
+                if (!args.Cancel) selectedTokens.Remove(gone);
+            }
+            foreach (var v in values) if (!selectedTokens.Any(t => t.Value == v)) selectedTokens.Add(new EditToken(v));
+            base.OnTextChanged(e);
+        }
+    }
+
+    /// <summary>A token of a token editor.</summary>
+    public class EditToken
+    {
+        public EditToken(string value) { Value = value; Text = value; }
+        public string Value { get; }
+        public string Text { get; set; }
+    }
+
+    public class RemovingTokenEventArgs : CancelEventArgs
+    {
+        public RemovingTokenEventArgs(EditToken token, eEventSource source) { Token = token; EventSource = source; }
+        public EditToken Token { get; }
+        public eEventSource EventSource { get; }
     }
 
     public delegate void CheckBoxXChangeEventHandler(object sender, CheckBoxXChangeEventArgs e);

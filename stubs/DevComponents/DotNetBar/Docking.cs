@@ -76,6 +76,19 @@ namespace DevComponents.DotNetBar
                 else site.Height = Math.Max(site.Height, Math.Max(bar.Height, 150));
             }
         }
+
+        /// <summary>Docks a bar beside a bar already on the site, on the side of it given.</summary>
+        public void Dock(Bar referenceBar, Bar bar, eDockSide side)
+        {
+            if (referenceBar == null || referenceBar.Parent != site) { Dock(bar); return; }
+            bar.Dock = side == eDockSide.Left ? DockStyle.Left : side == eDockSide.Right ? DockStyle.Right
+                : side == eDockSide.Top ? DockStyle.Top : side == eDockSide.Bottom ? DockStyle.Bottom : DockStyle.Fill;
+            if (bar.Dock == DockStyle.Left || bar.Dock == DockStyle.Right) bar.Width = Math.Max(bar.Width, 200);
+            else if (bar.Dock != DockStyle.Fill) bar.Height = Math.Max(bar.Height, 150);
+            site.Controls.Add(bar);
+            bar.DockedSite = site;
+            bar.DockSide = referenceBar.DockSide;
+        }
     }
 
     public class BarStateChangedEventArgs : EventArgs
@@ -122,6 +135,8 @@ namespace DevComponents.DotNetBar
         public DotNetBarManager(IContainer container) : this() { container?.Add(this); }
 
         public List<Bar> Bars { get; } = new List<Bar>();
+        /// <summary>The items defined on the manager, docked or not.</summary>
+        public SubItemsCollection Items { get; } = new SubItemsCollection((BaseItem)null);
         public DockSite LeftDockSite { get; set; }
         public DockSite RightDockSite { get; set; }
         public DockSite TopDockSite { get; set; }
@@ -165,6 +180,16 @@ namespace DevComponents.DotNetBar
             OnBarStateChanged(new BarStateChangedEventArgs(bar, eBarStateChange.BarUndocked));
         }
 
+        /// <summary>Selects the dock tab that holds the parent form's active MDI child (the item's Tag).</summary>
+        protected void MdiChildActivated()
+        {
+            var child = ParentForm?.ActiveMdiChild;
+            if (child == null) return;
+            foreach (var bar in Bars)
+                foreach (BaseItem i in bar.Items)
+                    if (i is DockContainerItem d && d.Tag == child) { bar.SelectedDockContainerItem = d; return; }
+        }
+
         public void RemoveBar(Bar bar)
         {
             Bars.Remove(bar);
@@ -204,5 +229,22 @@ namespace DevComponents.DotNetBar
         public int ItemExpandedBackgroundGradientAngle { get; set; } = 90;
         public ePredefinedColorScheme PredefinedColorScheme { get; set; }
         public Color CustomizeBackground { get; set; }
+    }
+
+    /// <summary>The MDI client area of a form that is an MDI container.</summary>
+    public class MdiClientController : Component
+    {
+        private Form parentForm;
+        public Form ParentForm { get => parentForm; set { parentForm = value; RenewMdiClient(); } }
+        public MdiClient MdiClient { get; private set; }
+
+        /// <summary>Finds the form's MDI client again.</summary>
+        public void RenewMdiClient()
+        {
+            MdiClient = null;
+            if (parentForm == null) return;
+            foreach (Control c in parentForm.Controls)
+                if (c is MdiClient m) { MdiClient = m; break; }
+        }
     }
 }

@@ -225,21 +225,35 @@ namespace DevComponents.DotNetBar
             base.OnClick(e);
         }
 
+        /// <summary>Whether the item may show its sub items as a popup.</summary>
+        protected internal virtual bool CanShowPopup => true;
+
+        /// <summary>A mouse press on the item; its views open their popups themselves.</summary>
+        protected internal virtual void ButtonMouseDown(MouseEventArgs e) { }
+
+        /// <summary>A key pressed while the item has the focus: Enter and Space click it.</summary>
+        public virtual void InternalKeyDown(KeyEventArgs e)
+        {
+            if (e.KeyCode == Keys.Enter || e.KeyCode == Keys.Space) RaiseClick();
+        }
+
         internal override IEnumerable<ToolStripItem> CreateViews(bool inMenu)
         {
             if (BeginGroup) yield return new ToolStripSeparator();
-            if (inMenu || SubItems.Count > 0)
+            if (inMenu || (SubItems.Count > 0 && CanShowPopup))
             {
                 ToolStripDropDownItem v = inMenu ? new ToolStripMenuItem() : (ToolStripDropDownItem)new ToolStripDropDownButton();
-                if (SubItems.Count == 0) v.Click += (s, e) => OnClick(EventArgs.Empty);
+                v.MouseDown += (s, e) => ButtonMouseDown(e);
+                if (SubItems.Count == 0 || !CanShowPopup) v.Click += (s, e) => OnClick(EventArgs.Empty);
                 else v.DropDownOpening += (s, e) => { OnClick(EventArgs.Empty); PopupOpen?.Invoke(this, EventArgs.Empty); Fill(v.DropDownItems, SubItems, true); };
-                if (SubItems.Count > 0) v.DropDownItems.Add(new ToolStripMenuItem());
+                if (SubItems.Count > 0 && CanShowPopup) v.DropDownItems.Add(new ToolStripMenuItem());
                 v.DropDownClosed += (s, e) => PopupClose?.Invoke(this, EventArgs.Empty);
                 View = v;
             }
             else
             {
                 View = new ToolStripButton();
+                View.MouseDown += (s, e) => ButtonMouseDown(e);
                 View.Click += (s, e) => OnClick(EventArgs.Empty);
             }
             UpdateView(View);
@@ -256,6 +270,7 @@ namespace DevComponents.DotNetBar
         /// <summary>Shows the sub items as a context menu at the screen point given.</summary>
         public void Popup(Point p)
         {
+            if (!CanShowPopup) return;
             var menu = new ContextMenuStrip();
             PopupOpen?.Invoke(this, EventArgs.Empty);
             PopupShowing?.Invoke(this, EventArgs.Empty);
@@ -267,6 +282,32 @@ namespace DevComponents.DotNetBar
         public void PopupMenu(Point p) { Popup(p); }
         public void PopupMenu(int x, int y) { Popup(new Point(x, y)); }
         public void ClosePopup() { }
+    }
+
+    /// <summary>A colour swatch of a colour menu; a click picks its colour.</summary>
+    public class ColorItem : BaseItem
+    {
+        public ColorItem() { }
+        public Color Color { get; set; }
+        public Size DesiredSize { get; set; } = new Size(13, 13);
+
+        internal override IEnumerable<ToolStripItem> CreateViews(bool inMenu)
+        {
+            if (BeginGroup) yield return new ToolStripSeparator();
+            View = new ToolStripMenuItem { DisplayStyle = ToolStripItemDisplayStyle.Image };
+            View.Click += (s, e) => OnClick(EventArgs.Empty);
+            UpdateView(View);
+            yield return View;
+        }
+
+        internal override void UpdateView(ToolStripItem v)
+        {
+            base.UpdateView(v);
+            var swatch = new Bitmap(Math.Max(1, DesiredSize.Width), Math.Max(1, DesiredSize.Height));
+            using (var g = Graphics.FromImage(swatch)) g.Clear(Color);
+            v.Image = swatch;
+            v.ToolTipText = string.IsNullOrEmpty(Tooltip) ? Color.Name : Tooltip;
+        }
     }
 
     /// <summary>A text label.</summary>
@@ -326,8 +367,15 @@ namespace DevComponents.DotNetBar
     public class GalleryContainer : ItemContainer
     {
         public Size DefaultSize { get; set; }
-        private readonly Dictionary<BaseItem, object> groups = new Dictionary<BaseItem, object>();
-        public void SetGalleryGroup(BaseItem item, object group) { groups[item] = group; }
+        private readonly Dictionary<BaseItem, GalleryGroup> groups = new Dictionary<BaseItem, GalleryGroup>();
+        public void SetGalleryGroup(BaseItem item, GalleryGroup group) { groups[item] = group; }
+    }
+
+    /// <summary>A named group of a gallery's items.</summary>
+    public class GalleryGroup : Component
+    {
+        public string Name { get; set; }
+        public string Text { get; set; }
     }
 
     /// <summary>Hosts a Windows Forms control among the items.</summary>
@@ -413,5 +461,13 @@ namespace DevComponents.DotNetBar
         public bool NewChecked { get; }
         public eEventSource EventSource { get; }
         public bool Cancel { get; set; }
+    }
+}
+
+namespace DevComponents.DotNetBar.ScrollBar
+{
+    /// <summary>The scroll bar of an item container.</summary>
+    public class ScrollBarCore
+    {
     }
 }

@@ -82,6 +82,7 @@ namespace DevComponents.DotNetBar.Controls
     {
         public ElementStyle BackgroundStyle { get; } = new ElementStyle();
         public RichTextBox RichTextBox => this;
+        public Color BackColorRichTextBox { get => BackColor; set => BackColor = value; }
     }
 
     /// <summary>A list view.</summary>
@@ -385,10 +386,14 @@ namespace DevComponents.DotNetBar
         public event EventHandler SelectedColorChanged;
 
         /// <summary>Shows the colour dialog; the colour picked becomes the selected colour.</summary>
-        public void DisplayMoreColorsDialog()
+        public DialogResult DisplayMoreColorsDialog()
         {
             using (var d = new ColorDialog { Color = SelectedColor, FullOpen = true })
-                if (d.ShowDialog(FindForm()) == DialogResult.OK) SelectedColor = d.Color;
+            {
+                var result = d.ShowDialog(FindForm());
+                if (result == DialogResult.OK) SelectedColor = d.Color;
+                return result;
+            }
         }
 
         protected override void OnClick(EventArgs e)

@@ -5,9 +5,17 @@ using System.Collections.Specialized;
 using System.Collections.ObjectModel;
 using System.Linq;
 
+namespace DevComponents.DotNetBar.SuperGrid.Primitives
+{
+    /// <summary>A list of the grid's elements.</summary>
+    public class CustomCollection<T> : Collection<T>
+    {
+    }
+}
+
 namespace DevComponents.DotNetBar.SuperGrid
 {
-    public abstract class GridElementCollection<T> : Collection<T> where T : GridElement
+    public abstract class GridElementCollection<T> : Primitives.CustomCollection<T> where T : GridElement
     {
         private readonly GridElement _owner;
 

@@ -15,9 +15,12 @@ using DevComponents.DotNetBar.SuperGrid.Style;
 namespace DevComponents.DotNetBar.SuperGrid
 {
     /// <summary>Anything the grid lays out and paints.</summary>
-    public abstract class GridElement
+    public abstract class GridElement : INotifyPropertyChanged
     {
         private SuperGridControl _superGrid;
+
+        public event PropertyChangedEventHandler PropertyChanged;
+        protected virtual void OnPropertyChanged(string propertyName) => PropertyChanged?.Invoke(this, new PropertyChangedEventArgs(propertyName));
 
         public GridElement Parent { get; internal set; }
         public object Tag { get; set; }
@@ -810,6 +813,9 @@ namespace DevComponents.DotNetBar.SuperGrid
 
 
         public void SetActive() => GridPanel?.SetActiveCell(this);
+
+        /// <summary>Makes the cell the active one, and selects it too when asked.</summary>
+        public void SetActive(bool select) { SetActive(); if (select) IsSelected = true; }
 
         /// <summary>Whether the cell is the one being edited.</summary>
         public bool IsEditorCell => SuperGrid?.ActiveEditor != null && SuperGrid.EditCell == this;

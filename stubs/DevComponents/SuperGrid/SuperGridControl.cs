@@ -13,8 +13,11 @@ using DevComponents.DotNetBar.SuperGrid.Style;
 namespace DevComponents.DotNetBar.SuperGrid
 {
     [ToolboxItem(true)]
-    public class SuperGridControl : Control
+    public class SuperGridControl : Control, INotifyPropertyChanged
     {
+        public event PropertyChangedEventHandler PropertyChanged;
+        protected virtual void OnPropertyChanged(string propertyName) => PropertyChanged?.Invoke(this, new PropertyChangedEventArgs(propertyName));
+
         private const int TextRowHeight = 20;
         private readonly VScrollBar _vScroll = new VScrollBar { Dock = DockStyle.Right, Visible = false };
         private readonly HScrollBar _hScroll = new HScrollBar { Dock = DockStyle.Bottom, Visible = false };
@@ -244,7 +247,7 @@ namespace DevComponents.DotNetBar.SuperGrid
             _textRowLinks.AddRange(links.Select(l => Tuple.Create(l.Item1, l.Item2, row)));
         }
 
-        private static void UpdateScrollBar(ScrollBar bar, int content, int view)
+        private static void UpdateScrollBar(System.Windows.Forms.ScrollBar bar, int content, int view)
         {
             bool show = content > view && view > 0;
             if (bar.Visible != show) bar.Visible = show;

@@ -63,6 +63,28 @@ Namespace CalteNor
         End Sub
 
         <Fact>
+        Public Sub ColourPickerReturnsTheSwatchPickedWithTheOpacityItHad()
+            Dim picker As New CustomColorPickerButton() With {.Size = New Size(60, 22), .AllowNoColor = True}
+            picker.SelectedColor = Color.FromArgb(128, 0, 0, 255)
+            Dim changed = 0
+            AddHandler picker.SelectedColorChanged, Sub(s, e) changed += 1
+            Dim swatch = Function(argb As Color) picker.SubItems.Cast(Of BaseItem)().
+                SelectMany(Function(c) c.SubItems.Cast(Of BaseItem)()).
+                OfType(Of ColorItem)().
+                First(Function(c) c.Color.ToArgb() = argb.ToArgb())
+
+            swatch(Color.FromArgb(252, 0, 0)).RaiseClick()
+            Assert.Equal(Color.FromArgb(128, 252, 0, 0), picker.SelectedColor)
+            Assert.Equal(1, changed)
+
+            ' After "no colour" a swatch comes with its own opacity.
+            picker.SubItems.OfType(Of NoColorItem)().Single().RaiseClick()
+            Assert.Equal(0, picker.SelectedColor.A)
+            swatch(Color.FromArgb(0, 255, 0)).RaiseClick()
+            Assert.Equal(Color.FromArgb(255, 0, 255, 0), picker.SelectedColor)
+        End Sub
+
+        <Fact>
         Public Sub NumericBoxRefusesTextThatIsNoNumberAndClampsToItsLimits()
             Dim box As New NumericTextBox() With {
                 .ValidatingEventHandler = New DoubleValidatingEventHandler(),

@@ -685,5 +685,17 @@ Namespace My.Resources
                 Return CType(ResourceManager.GetObject("warning_small_16x16", resourceCulture), System.Drawing.Bitmap)
             End Get
         End Property
+
+        Friend ReadOnly Property end_cap_16x16() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("end_cap_16x16", resourceCulture), System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property start_cap_16x16() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("start_cap_16x16", resourceCulture), System.Drawing.Bitmap)
+            End Get
+        End Property
     End Module
 End Namespace

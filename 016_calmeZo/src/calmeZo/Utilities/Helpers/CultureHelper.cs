@@ -4,7 +4,7 @@ using System.Text;
 namespace calmeZo.Utilities.Helpers
 {
     /// <summary>
-    /// The number separators of the current culture, and a culture's settings as text for display.
+    /// The number separators and negative sign of the current culture, and a culture's settings as text for display.
     /// </summary>
     public static class CultureHelper
     {
@@ -16,6 +16,11 @@ namespace calmeZo.Utilities.Helpers
         public static string GetNumberGroupSeparator()
         {
             return CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator;
+        }
+
+        public static string GetNegativeSign()
+        {
+            return CultureInfo.CurrentCulture.NumberFormat.NegativeSign;
         }
 
         /// <summary>
