@@ -181,6 +181,12 @@ Namespace ResourceAccess
             End Get
         End Property
         
+        Friend Shared ReadOnly Property strContextMenuTitle() As String
+            Get
+                Return ResourceManager.GetString("strContextMenuTitle", resourceCulture)
+            End Get
+        End Property
+        
         Friend Shared ReadOnly Property str_Void() As String
             Get
                 Return ResourceManager.GetString("str_Void", resourceCulture)
