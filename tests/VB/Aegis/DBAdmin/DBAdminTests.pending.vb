@@ -1,0 +1,152 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports UUBase.Common.Core
+Imports UUBase.Data.Core.Files
+
+Namespace Aegis.DBAdmin
+
+    ''' <summary>
+    ''' The database window (Aegis.DBAdmin.MainForm) on a copy of the shipped default database: its
+    ''' menus add, open and delete items, its editors change them, the save button writes them.
+    ''' </summary>
+    Public Class DBAdminTests
+        Implements IDisposable
+
+        Private ReadOnly _path As String = Path.Combine(Path.GetTempPath(), "dbadmin-" & Guid.NewGuid().ToString("N") & ".aegisdata")
+        Private ReadOnly _global As New Global.Aegis.GlobalSettings()
+        Private ReadOnly _repository As CompressedFlatFileRepositoryService
+
+        Public Sub New()
+            File.Copy(Path.Combine(AppContext.BaseDirectory, "Samples", "Data", "Aegis.aegisdata"), _path)
+            _repository = New CompressedFlatFileRepositoryService(_path)
+            _repository.Load()
+            _global.ActiveRepository = _repository
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            File.Delete(_path)
+        End Sub
+
+        Private Function OpenWindow() As Global.Aegis.DBAdmin.MainForm
+            Dim window As New Global.Aegis.DBAdmin.MainForm(_global, _repository)
+            window.Show()
+            Application.DoEvents()
+            Return window
+        End Function
+
+        Private Shared Function Member(Of T)(owner As Object, name As String) As T
+            Return CType(owner.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(owner), T)
+        End Function
+
+        Private Shared Sub Click(window As Object, name As String)
+            Dim item = Member(Of Object)(window, name)
+            If TypeOf item Is ToolStripItem Then
+                CType(item, ToolStripItem).PerformClick()
+            Else
+                CType(item, DevComponents.DotNetBar.BaseItem).RaiseClick()
+            End If
+            Application.DoEvents()
+        End Sub
+
+        Private Function Reopened() As CompressedFlatFileRepositoryService
+            Dim repository As New CompressedFlatFileRepositoryService(_path)
+            repository.Load()
+            Return repository
+        End Function
+
+        <Fact>
+        Public Sub OpensOnTheDefaultDatabase()
+            Using window = OpenWindow()
+                Dim grid = Member(Of Stroma.Grid.GridControl)(window, "ExplosivesNPGridControl")
+                Assert.Equal(_repository.Explosives.Count, grid.Rows.Count)
+                Assert.NotEqual(0, grid.Rows.Count)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub AddedItemsOfEachKindOpenTheirEditorAndAreSaved()
+            Using window = OpenWindow()
+                Dim counts = {_repository.Mines.Count, _repository.Explosives.Count, _repository.Rocks.Count,
+                              _repository.Primers.Count, _repository.Detonators.Count, _repository.DrillRigs.Count}
+                For Each item In {"MinesAddToolStripMenuItem", "ExplosivesAddToolStripMenuItem", "RocksAddToolStripMenuItem",
+                                  "AddPrimersMenuItem", "DetonatorsAddToolStripMenuItem", "DrillRigsAddToolStripMenuItem"}
+                    Click(window, item)
+                Next
+                ' Each new item's editor is a document of the window.
+                Assert.Equal(6, window.MdiChildren.Length)
+                Click(window, "SaveButton")
+            End Using
+            Dim saved = Reopened()
+            Assert.Equal({_repository.Mines.Count, _repository.Explosives.Count, _repository.Rocks.Count,
+                          _repository.Primers.Count, _repository.Detonators.Count, _repository.DrillRigs.Count},
+                         {saved.Mines.Count, saved.Explosives.Count, saved.Rocks.Count,
+                          saved.Primers.Count, saved.Detonators.Count, saved.DrillRigs.Count})
+        End Sub
+
+        <Fact>
+        Public Sub EditedDetonatorIsFoundAfterReopening()
+            Dim detonator = _repository.Detonators.Items.First()
+            Using editor As New Global.Aegis.DBAdmin.Detonator.DetonatorForm3(_global, detonator, False)
+                editor.Show()
+                Dim manufacturer = Member(Of Control)(editor, "ManufacturerNameTextBox")
+                manufacturer.Text = "EDITED SUPPLIER"
+                Application.DoEvents()
+            End Using
+            Assert.True(_repository.IsDirty)
+            _repository.Save()
+            Assert.Equal("EDITED SUPPLIER", Reopened().Detonators.Items.Single(Function(d) d.UniqueID = detonator.UniqueID).ManufacturerName)
+        End Sub
+
+        <Fact>
+        Public Sub DeletedRockIsGoneAfterSaving()
+            Dim rock = _repository.Rocks.Items.First()
+            Using window = OpenWindow()
+                Member(Of Stroma.Grid.GridControl)(window, "RocksNPGridControl").SelectElement(rock)
+                Click(window, "RocksDeleteToolStripMenuItem")
+                Click(window, "SaveButton")
+            End Using
+            Assert.DoesNotContain(Reopened().Rocks.Items, Function(r) r.UniqueID = rock.UniqueID)
+        End Sub
+
+        <Fact>
+        Public Sub WaveCalculatorWorksOutTheModuliOfTheRock()
+            Dim rock As New Rock()
+            Using calculator As New Global.Aegis.DBAdmin.Calculators.WaveRockCalculatorForm(_global, rock)
+                calculator.Show()
+                Member(Of CalteNor.Common.BindingComponents.UnitNumericDisplayTextbox)(calculator, "DensityTextbox").Value = 2.7
+                Member(Of CalteNor.Common.BindingComponents.UnitNumericDisplayTextbox)(calculator, "PWaveVelocityTextbox").Value = 5000
+                Dim swave = Member(Of CalteNor.Common.BindingComponents.UnitNumericDisplayTextbox)(calculator, "SWaveVelocityTextbox")
+                swave.Value = 3000
+                swave.Focus()
+                calculator.ValidateChildren()
+            End Using
+            ' G = ρVs² = 2700 · 3000² Pa = 24.3 GPa.
+            Assert.Equal(24.3, rock.ShearModulus, 3)
+        End Sub
+
+        <Fact>
+        Public Sub ModulusCalculatorRefusesARockThatCannotBe()
+            Dim velocities = Global.Aegis.DBAdmin.Calculators.ModulusRockCalculatorForm.WaveVelocities(2.7, 60, 0.25)
+            ' Vs² = E/2ρ(1+ν) and Vp² = 3Vs² when ν = 1/4.
+            Assert.Equal(System.Math.Sqrt(60000000000.0 / (2 * 2700 * 1.25)), velocities.Item2, 6)
+            Assert.Equal(System.Math.Sqrt(3) * velocities.Item2, velocities.Item1, 6)
+            Assert.Null(Global.Aegis.DBAdmin.Calculators.ModulusRockCalculatorForm.WaveVelocities(2.7, 60, 0.5))
+            Assert.Null(Global.Aegis.DBAdmin.Calculators.ModulusRockCalculatorForm.WaveVelocities(0, 60, 0.25))
+        End Sub
+
+        <Fact>
+        Public Sub CloningADrillRigNeedsADesignerLicence()
+            Dim rig = _repository.DrillRigs.Items.First()
+            Dim count = _repository.DrillRigs.Count
+            Using window = OpenWindow()
+                Member(Of Stroma.Grid.GridControl)(window, "DrillRigsNPGridControl").SelectElement(rig)
+                Click(window, "CloneToolStripMenuItem")
+            End Using
+            ' No licence is held here, so the clone is refused.
+            Assert.Equal(count, _repository.DrillRigs.Count)
+        End Sub
+
+    End Class
+
+End Namespace
