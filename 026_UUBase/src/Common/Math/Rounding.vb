@@ -148,6 +148,14 @@ Namespace Common.Math
             Return System.Math.Round(value, System.Math.Min(15, Digits + 2))
         End Function
 
+        ''' <summary>The rounded value written in the culture given, with or without its trailing zeros.</summary>
+        Public Function RoundToString(value As Double, showTrailingZeros As Boolean, culture As IFormatProvider) As String
+            If Double.IsNaN(value) OrElse Double.IsInfinity(value) Then Return value.ToString(culture)
+            Dim r = Round(value)
+            If showTrailingZeros Then Return r.ToString("F" & Digits.ToString(), culture)
+            Return r.ToString("0." & New String("#"c, System.Math.Max(1, Digits)), culture)
+        End Function
+
         ''' <summary>The rounded value written with the decimals of RoundTo (trailing zeros kept unless the option drops them).</summary>
         Public Overridable Function RoundToString(value As Double) As String
             If Double.IsNaN(value) OrElse Double.IsInfinity(value) Then Return value.ToString()
