@@ -27,6 +27,19 @@ Public Class EditControlAngle
 #End Region
 
     ''' <summary>
+    ''' The column hands its angle convention and format in through its EditorParams. The text
+    ''' typed goes into the cell when the editor loses the focus.
+    ''' </summary>
+    Public Sub New(ByVal arguments As RotationAngleEditControlArguments)
+        InitializeComponent()
+        AngularConverter = arguments.AngleConverter
+        IsDumpConvention = arguments.IsDumpConvention
+        DisplayedDigits = arguments.DisplayedDigits
+        DisplayTrailingZeros = arguments.DisplayTrailingZeros
+        AddHandler LostFocus, AddressOf UpdateEditorValue
+    End Sub
+
+    ''' <summary>
     ''' Blank or whitespace text clears the cell value. Text equal to the last recorded text is
     ''' not parsed again. A NaN parse result leaves the cell value as it was.
     ''' </summary>

@@ -38,6 +38,23 @@ Partial Public Class EditControlDoubleText
 
 	Public Property EmptyInputIsNaN As Boolean
 
+	Public Sub New()
+		InitializeComponent()
+	End Sub
+
+	''' <summary>
+	''' The column hands its digits, trailing zeros, the infinity and NaN it shows and how an empty
+	''' entry reads in through its EditorParams.
+	''' </summary>
+	Public Sub New(ByVal arguments As DoubleTextInputArguments)
+		Me.New()
+		DisplayedDigits = arguments.DisplayedDigits
+		DisplayTrailingZeros = arguments.DisplayTrailingZeros
+		_AllowInfinity = arguments.ShowInfinity
+		_AllowNaN = arguments.ShowNaN
+		EmptyInputIsNaN = arguments.EmptyInputIsNaN
+	End Sub
+
 	Public Overrides ReadOnly Property EditorFormattedValue As String
 		Get
 			Dim Display As String

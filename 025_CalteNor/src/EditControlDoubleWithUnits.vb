@@ -109,6 +109,16 @@ Public Class EditControlDoubleWithUnits
 
         Public Property EmptyInputIsNaN As Boolean
 
+        Public Sub New(ByVal displayedDigits As Integer, ByVal displayTrailingZeros As Boolean, ByVal unitConverter As UUBase.Common.Math.Units.UnitConverter, ByVal displayUnit As Integer, ByVal showInfinity As Boolean, ByVal showNaN As Boolean, ByVal emptyInputIsNaN As Boolean)
+            Me.DisplayedDigits = displayedDigits
+            Me.DisplayTrailingZeros = displayTrailingZeros
+            Me.UnitConverter = unitConverter
+            Me.DisplayUnit = displayUnit
+            Me.ShowInfinity = showInfinity
+            Me.ShowNaN = showNaN
+            Me.EmptyInputIsNaN = emptyInputIsNaN
+        End Sub
+
     End Class
 
 End Class

@@ -421,4 +421,11 @@ End Class
         System.ComponentModel.LicenseManager.Validate(GetType(GridColumnDecimals))
     End Sub
 
+    Protected Sub New()
+    End Sub
+
+    Protected Sub New(ByVal name As String)
+        MyBase.New(name)
+    End Sub
+
 End Class

@@ -3,13 +3,24 @@ Imports UUBase.Common.Math.Units
 ''' <summary>
 ''' A grid column of decimal values that carry a unit: the digits settings of GridColumnDecimals plus
 ''' the unit converter and the unit the values are shown in. Subclasses rebuild their editors from
-''' these in RefreshEditors.
+''' these in RefreshEditors. The grid shows them in the default metric or imperial unit as its units
+''' say.
 ''' </summary>
 Public MustInherit Class GridColumnDecimalWithUnits
     Inherits GridColumnDecimals
-    Implements IDisplayDecimalsWithUnits
+    Implements IDisplayDecimalsWithUnits, IDefineSeparateDefaultUnits
 
     Private _unitConverter As UnitConverter
+
+    Protected Sub New()
+    End Sub
+
+    Protected Sub New(ByVal name As String)
+        MyBase.New(name)
+    End Sub
+
+    Public Property DefaultMetricUnit As Integer Implements IDefineSeparateDefaultUnits.DefaultMetricUnit
+    Public Property DefaultImperialUnit As Integer Implements IDefineSeparateDefaultUnits.DefaultImperialUnit
 
     Public Property UnitConverter As UnitConverter Implements IDisplayDecimalsWithUnits.UnitConverter
         Get

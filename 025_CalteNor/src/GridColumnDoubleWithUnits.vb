@@ -11,6 +11,17 @@ Public Class GridColumnDoubleWithUnits
 
 #End Region
 
+    Public Sub New()
+        EditorType = GetType(EditControlDoubleWithUnits)
+        RefreshEditors()
+    End Sub
+
+    Public Sub New(ByVal name As String)
+        MyBase.New(name)
+        EditorType = GetType(EditControlDoubleWithUnits)
+        RefreshEditors()
+    End Sub
+
 
 #Region "========= Properties =========="
 

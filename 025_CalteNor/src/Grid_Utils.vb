@@ -223,6 +223,22 @@ Public Class EditControlComboDoubleWithUnits
     Private _displayedDigits As Integer
     Private _displayTrailingZeros As Boolean
 
+    ''' <summary>
+    ''' The column hands its values (in the base unit) and their format in; each is listed in the
+    ''' column's unit and picks its base value.
+    ''' </summary>
+    Public Sub New(ByVal arguments As InputArguments)
+        _dataSource = arguments.DataSource
+        _displayedDigits = arguments.DisplayedDigits
+        _displayTrailingZeros = arguments.DisplayTrailingZeros
+        _unitConverter = arguments.UnitConverter
+        _displayUnitIndex = arguments.DisplayUnit
+        If _dataSource Is Nothing Then Return
+        For Each value As Double In _dataSource
+            Nodes.Add(New DevComponents.AdvTree.Node(value.FormatDecimal(_unitConverter, _displayUnitIndex, _displayedDigits, _displayTrailingZeros)) With {.Tag = value})
+        Next
+    End Sub
+
     Public Overrides ReadOnly Property EditorFormattedValue() As String
         Get
             If EditorCell Is Nothing Then Return MyBase.EditorFormattedValue

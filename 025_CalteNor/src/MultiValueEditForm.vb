@@ -18,6 +18,28 @@ Partial Public Class MultiValueEditForm
     Public Property Output As IList
 #End Region
 
+#Region "Constructors"
+    ''' <summary>
+    '''     Edits the values given one a row, of the type given (Double shown with the converter's
+    '''     unit where one is given, or String), sorted as asked.
+    ''' </summary>
+    Public Sub New(ByVal values As IList, ByVal dataType As Type, ByVal unitConverter As UnitConverter,
+                   ByVal displayedDigits As Integer, ByVal displayTrailingZeros As Boolean, ByVal sortType As SortValues)
+        InitializeComponent()
+        _dataType = dataType
+        _eSortType = sortType
+        _DataWrappers = New List(Of DataWrapper)
+        If values IsNot Nothing Then
+            For Each value As Object In values
+                _DataWrappers.Add(New DataWrapper(value))
+            Next
+        End If
+        SetUpColumns(dataType, unitConverter, displayedDigits, displayTrailingZeros)
+        SetDecimalPlaces(displayedDigits, displayTrailingZeros)
+        SortData()
+    End Sub
+#End Region
+
 #Region "Methods"
     ''' <summary>
     '''     Selects the item in the SuperGridControl and makes its row the active row.
@@ -335,6 +357,10 @@ Partial Public Class MultiValueEditForm
     Partial Public Class DataWrapper
         Public Const PI_DATA As String = "Data"
         Public Property Data As Object
+
+        Public Sub New(ByVal data As Object)
+            Me.Data = data
+        End Sub
     End Class
 #End Region
 End Class
