@@ -101,6 +101,20 @@ Namespace CalteNor
             End Using
         End Sub
 
+        <Fact>
+        Public Sub NumberKeysTakeOneLeadingMinusAndOneSeparator()
+            Dim keys As New DoubleKeyPressEventHandler()
+            Dim minus = calmeZo.Utilities.Helpers.CultureHelper.GetNegativeSign()(0)
+            Dim point = calmeZo.Utilities.Helpers.CultureHelper.GetNumberDecimalSeparator()(0)
+            Assert.True(keys.ValidateCharacter("12", "3"c, 2, 0))
+            Assert.True(keys.ValidateCharacter("12", minus, 0, 0))
+            Assert.False(keys.ValidateCharacter("12", minus, 1, 0))
+            Assert.False(keys.ValidateCharacter("-5", minus, 0, 0))
+            Assert.True(keys.ValidateCharacter("1", point, 1, 0))
+            Assert.False(keys.ValidateCharacter("1" & point & "5", point, 3, 0))
+            Assert.False(keys.ValidateCharacter("12", "a"c, 2, 0))
+        End Sub
+
     End Class
 
 End Namespace
