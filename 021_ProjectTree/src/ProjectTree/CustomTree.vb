@@ -21,6 +21,37 @@ Namespace ProjectTree
 
         Private components As System.ComponentModel.IContainer
 
+        ''' <summary>
+        ''' Joins the handlers of the tree's own events: renames end in the node's Id, expanding and
+        ''' collapsing are kept on the project nodes, and the cells get their colour glyphs.
+        ''' </summary>
+        Public Sub New()
+            m_selectedNodes = New HashSet(Of NodeClass.AbstractProjectTreeNode)
+            AddHandler AfterCellEdit, AddressOf Rename_AfterCellEdit
+            AddHandler AfterExpand, AddressOf OnAfterNodeExpand
+            AddHandler AfterCollapse, AddressOf OnAfterNodeCollapse
+            NodeDisplay.SystemRenderer = New GlyphRenderer(AddressOf DrawColorGlyph)
+        End Sub
+
+        ''' <summary>
+        ''' Draws the cells as the system renderer does, then hands each drawn cell to the glyph
+        ''' handler.
+        ''' </summary>
+        Private Class GlyphRenderer
+            Inherits NodeSystemRenderer
+
+            Private ReadOnly _cellRendered As EventHandler(Of NodeCellRendererEventArgs)
+
+            Public Sub New(ByVal cellRendered As EventHandler(Of NodeCellRendererEventArgs))
+                _cellRendered = cellRendered
+            End Sub
+
+            Public Overrides Sub DrawCellText(ByVal e As NodeCellRendererEventArgs)
+                MyBase.DrawCellText(e)
+                _cellRendered(Me, e)
+            End Sub
+        End Class
+
 #End Region
 
 #Region " Node Collapse and Expand Control "
@@ -356,12 +387,12 @@ Namespace ProjectTree
 
                     If parentRow IsNot Nothing Then
                         Dim selectionType As Type = parentRow.ProjectNode.GetType()
-                        Dim selectionTypeMatches As Boolean = ((GetType(NodeClass.GeometryTreeNode).IsAssignableFrom(selectionType)) Or
-                                                              (GetType(NodeClass.StlTreeNode).IsAssignableFrom(selectionType)) Or
-                                                              (GetType(NodeClass.ProBlastDesigner).IsAssignableFrom(selectionType)) Or
+                        Dim selectionTypeMatches As Boolean = ((GetType(NodeClass.CADPlaneTreeNode).IsAssignableFrom(selectionType)) Or
+                                                              (GetType(NodeClass.MeshProjectTreeNode).IsAssignableFrom(selectionType)) Or
+                                                              (GetType(NodeClass.PointAssetTreeNode).IsAssignableFrom(selectionType)) Or
                                                               (GetType(NodeClass.GenericProjectTreeNode(Of Blast)).IsAssignableFrom(selectionType)) Or
                                                               (GetType(NodeClass.GenericProjectTreeNode(Of Ring)).IsAssignableFrom(selectionType)) Or
-                                                              (GetType(NodeClass.ProCadDesigner).IsAssignableFrom(selectionType)))
+                                                              (GetType(NodeClass.CADPathTreeNode).IsAssignableFrom(selectionType)))
                         If selectionTypeMatches Then
                             For Each otherrow In SelectedNodes
                                 Dim otherTreeRow As ProjectTreeRow = TryCast(otherrow, ProjectTreeRow)
@@ -618,7 +649,7 @@ Namespace ProjectTree
 
             ' Change Visibilty command
             changeVisibilityButton = New ContextMenuItem(Me.ContextMenuBar, ResourceStrings.str_Toggle_Mesh_Visibility) With {
-                .GroupName = NodeClass.Mesh.GROUP_MESHSUB,
+                .GroupName = NodeClass.MeshProjectTreeNode.GROUP_MESHSUB,
                 .Image = ResourceImages.visible_16x16
             }
 
@@ -631,7 +662,7 @@ Namespace ProjectTree
             changeVisibilityButton.Checked = (From c In containerNodes Where (Not c.Visible)).Count = 0
 
             changeTransparencyButton = New ContextMenuItem(Me.ContextMenuBar, ResourceStrings.str_Toggle_Mesh_Transparency) With {
-                .GroupName = NodeClass.Mesh.GROUP_MESHSUB,
+                .GroupName = NodeClass.MeshProjectTreeNode.GROUP_MESHSUB,
                 .Image = ResourceImages.transparency_16x16
             }
 
@@ -652,7 +683,7 @@ Namespace ProjectTree
 
             ' Delete command
             deleteButton = New ContextMenuItem(Me.ContextMenuBar, ResourceStrings.str_Delete_Mesh) With {
-                .GroupName = NodeClass.Mesh.GROUP_MESHSUB,
+                .GroupName = NodeClass.MeshProjectTreeNode.GROUP_MESHSUB,
                 .Image = ResourceImages.delete_16x16.GetMenuImage(Not ReadOnlyMode)
             }
 
@@ -687,7 +718,7 @@ Namespace ProjectTree
                 ' Add the change colour
                 Dim colourImage As Bitmap = ResourceImages.color_swatch_16x16
                 colorButton = New ContextMenuItem(Me.ContextMenuBar, ResourceStrings.str_Change_Mesh_Colour) With {
-                    .GroupName = NodeClass.Mesh.GROUP_MESHSUB,
+                    .GroupName = NodeClass.MeshProjectTreeNode.GROUP_MESHSUB,
                     .Image = colourImage
                 }
 

@@ -9,6 +9,16 @@ Namespace ProjectTree
             System.ComponentModel.LicenseManager.Validate(GetType(ProjectTreeRow))
         End Sub
 
+        ''' <summary>
+        ''' The row of a project node, drawn with the defaults of its kind.
+        ''' </summary>
+        Public Sub New(ByVal node As ProjectTree.NodeClass.AbstractProjectTreeNode, ByVal defaults As NodeDefaults)
+            Me._node = node
+            Me._defaults = defaults
+            Style = New DevComponents.DotNetBar.ElementStyle()
+            AddCell()
+        End Sub
+
         Public ReadOnly Property ProjectNode() As ProjectTree.NodeClass.AbstractProjectTreeNode
             Get
                 Return Me._node
@@ -105,6 +115,21 @@ Namespace ProjectTree
 
         Shared Sub New()
             System.ComponentModel.LicenseManager.Validate(GetType(ColorGlyphAndActiveCell))
+        End Sub
+
+        ''' <summary>
+        ''' A cell with the node's text and icon, its colour glyph (drawn by the tree while
+        ''' isDrawEnable is set and the colour is not fully transparent) and, for the active item,
+        ''' its text in activeColor (a fully transparent activeColor leaves the row's text colour).
+        ''' </summary>
+        Public Sub New(ByVal row As ProjectTreeRow, ByVal text As String, ByVal image As System.Drawing.Image, ByVal glyphColor As System.Drawing.Color, ByVal activeColor As System.Drawing.Color, ByVal isDrawEnable As Boolean)
+            MyBase.New(text)
+            Me.Images.Image = image
+            Me._GlyphColor = glyphColor
+            Me._IsDrawEnable = isDrawEnable
+            If activeColor.A <> 0 Then
+                Me.StyleNormal = New DevComponents.DotNetBar.ElementStyle() With {.TextColor = activeColor}
+            End If
         End Sub
 
         Public ReadOnly Property GlyphColor() As System.Drawing.Color

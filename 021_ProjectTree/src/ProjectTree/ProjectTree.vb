@@ -144,6 +144,14 @@ Namespace ProjectTree
             ''' </summary>
             Public Shared ReadOnly GROUP_MESHES_COMMAND As String = "Group Meshes"
 
+            ''' <summary>
+            ''' Group names of the context menu's mesh items: the secondary mesh commands, the mesh
+            ''' type section and the option group whose type items check one another out.
+            ''' </summary>
+            Public Const GROUP_MESHSUB As String = "MeshSub"
+            Public Const GROUP_MESHTYPE As String = "MeshType"
+            Public Const GROUP_MESHTYPE_OPTION As String = "MeshTypeOption"
+
 #Region " Constructors "
             ''' <summary>
             ''' Constructors
@@ -419,11 +427,27 @@ Namespace ProjectTree
             Public Event TreeNodeContentsChanged(ByVal sender As AbstractProjectTreeNode)
 
             ''' <summary>
+            ''' The root is the root of its own tree, so the nodes added to it, and their changes,
+            ''' report to it.
+            ''' </summary>
+            Public Sub New()
+                _rootProject = Me
+            End Sub
+
+            ''' <summary>
             ''' Friend, so only code in this assembly can raise the event. The sender passed is the
             ''' node whose contents changed, not the root itself.
             ''' </summary>
             Friend Sub RaiseTreeNodeContentsChanged(ByVal sender As AbstractProjectTreeNode)
                 RaiseEvent TreeNodeContentsChanged(sender)
+            End Sub
+
+            ''' <summary>
+            ''' A node whose text changed asks for its row to be drawn again, which the control does
+            ''' by rebuilding its rows.
+            ''' </summary>
+            Friend Sub notifyTreeRedraw(ByVal sender As AbstractProjectTreeNode)
+                RaiseTreeNodeContentsChanged(sender)
             End Sub
 
 #Region " Public Properties "

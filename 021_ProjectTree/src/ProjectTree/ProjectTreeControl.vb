@@ -22,6 +22,53 @@ Public Class ProjectTreeControl
         LicenseManager.Validate(GetType(ProjectTreeControl))
     End Sub
 
+    ''' <summary>
+    ''' Lays out the tree and its context menu bar, makes the defaults of each kind of row (the
+    ''' host's designer sets their icons, heights and fonts) and rebuilds the rows, once the
+    ''' project's nodes have changed, when the application is idle.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+        Tree.ContextMenuBar = ContextMenuBar1
+
+        _projectNode = New NodeDefaults() With {.Height = 20}
+        _drillNode = New NodeDefaults() With {.Height = 20}
+        _ringSetReferenceNode = New NodeDefaults() With {.Height = 20}
+        _oreNode = New NodeDefaults() With {.Height = 20}
+        _explosiveNode = New NodeDefaults() With {.Height = 20}
+        _referenceLineNode = New NodeDefaults() With {.Height = 20}
+        _meshNode = New NodeDefaults() With {.Height = 20}
+        _pathNode = New NodeDefaults() With {.Height = 20}
+        _mineNode = New NodeDefaults() With {.Height = 20}
+        _sizesAndValuesNode = New NodeDefaults() With {.Height = 20}
+        _ringNode = New NodeDefaults() With {.Height = 20}
+        _blastResultNode = New NodeDefaults() With {.Height = 20}
+        _scenarioNode = New NodeDefaults() With {.Height = 20}
+        _blastNode = New NodeDefaults() With {.Height = 20}
+        _reportNode = New NodeDefaults() With {.Height = 20}
+        _meshContainerNode = New ContainerNodeDefaults() With {.Height = 20}
+        _meshGroupContainerNode = New ContainerNodeDefaults() With {.Height = 20}
+        _pathGroupContainerNode = New ContainerNodeDefaults() With {.Height = 20}
+        _generalContainerNode = New ContainerNodeDefaults() With {.Height = 20}
+        _ringSetContainerNode = New ContainerNodeDefaults() With {.Height = 20}
+        _ringCollectionContainerNode = New ContainerNodeDefaults() With {.Height = 20}
+        _blockModelNode = New NodeDefaults() With {.Height = 20}
+        _comparisonNode = New NodeDefaults() With {.Height = 20}
+        _costsAppliedNode = New NodeDefaults() With {.Height = 20}
+        _textNode = New NodeDefaults() With {.Height = 20}
+        _fieldNode = New NodeDefaults() With {.Height = 20}
+        _blockModelEvaluationNode = New NodeDefaults() With {.Height = 20}
+        _ringMeshResultsNode = New NodeDefaults() With {.Height = 20}
+        _planeNode = New NodeDefaults() With {.Height = 20}
+        _pointAssetNode = New NodeDefaults() With {.Height = 20}
+        _pointAssetGroupNode = New NodeDefaults() With {.Height = 20}
+        _planeGroupContainerNode = New ContainerNodeDefaults() With {.Height = 20}
+        _scalarFieldNode = New NodeDefaults() With {.Height = 20}
+
+        AddHandler Application.Idle, AddressOf UpdateTreeIfRequired
+        AddHandler Disposed, Sub() RemoveHandler Application.Idle, AddressOf UpdateTreeIfRequired
+    End Sub
+
 #Region "Default Node Definitions"
     Private _projectNode As NodeDefaults
     Private _drillNode As NodeDefaults
@@ -611,7 +658,7 @@ Public Class ProjectTreeControl
             node = ExplosiveNode
         ElseIf node_type = GetType(GenericProjectTreeNode(Of Mine)) Then
             node = MineNode
-        ElseIf node_type = GetType(MeshContainerTreeNode) Then
+        ElseIf node_type = GetType(MeshCollectionTreeNode) Then
             node = MeshContainerNode
         ElseIf TypeOf o Is ProjectTreeRoot Then
             node = ProjectNode
@@ -683,7 +730,7 @@ Public Class ProjectTreeControl
             Throw New Exception(String.Format("The project tree does not support node type '{0}'.", o.GetType().Name))
         End If
 
-        Dim left = New ProjectTreeRow(o, node)
+        Dim left = If(TypeOf node Is ContainerNodeDefaults, New ContainerTreeRow(o, DirectCast(node, ContainerNodeDefaults)), New ProjectTreeRow(o, node))
         For Each child In o.Children
             left.Nodes.Add(CreateUINode(child))
         Next

@@ -2,6 +2,20 @@ Namespace ProjectTree.NodeClass
     Public Class CollectionTreeNode
         Inherits AbstractProjectTreeNode
         Protected _name As String
+        ''' <summary>
+        ''' Group names of the context menu items; an item whose group differs from the one before it
+        ''' starts a new section.
+        ''' </summary>
+        Public Const GROUP_SHOWHIDE As String = "ShowHide"
+        Public Const GROUP_COLOUR As String = "Colour"
+        Public Const GROUP_DELETE As String = "Delete"
+
+        ''' <summary>
+        ''' The name is the folder's text.
+        ''' </summary>
+        Public Sub New(ByVal name As String)
+            _name = name
+        End Sub
 #Region "Overrides Implementation"
         Public Overrides ReadOnly Property AllowSelect() As Boolean
             Get

@@ -18,6 +18,11 @@ Namespace ProjectTree.NodeClass
 
         Private _type As MeshCollectionType
 
+        Public Sub New(ByVal name As String, ByVal type As MeshCollectionType)
+            MyBase.New(name)
+            _type = type
+        End Sub
+
 #Region "Override Implementation"
         Public Overrides ReadOnly Property AllowSelect() As Boolean
             Get

@@ -89,7 +89,7 @@ Namespace ProjectTree.NodeClass
                 End If
             End Set
         End Property
-        Private _children As List(Of AbstractProjectTreeNode)
+        Private _children As New List(Of AbstractProjectTreeNode)
         Protected ReadOnly Property ChildCount() As Integer
             Get
                 Return _children.Count
