@@ -1,0 +1,161 @@
+Imports UUBase.Common.Core
+Imports UUBase.Common.Math.Geometry
+Imports AegisRingSet = Global.Aegis.RingSet
+Imports AegisRingEntity = Global.Aegis.RingEntity
+
+Namespace Aegis.Views
+
+    ''' <summary>
+    ''' The views through their renderers: a ring set of two rings of three holes, each loaded with
+    ''' a charge holding one primer, drawn in the ring view, the plan view and the long section;
+    ''' what is drawn where (the hit tests find each item where the view draws it, the ring is
+    ''' fitted within the margins), what a setting hides, and a ring-view setting changed on the
+    ''' ring set reaching the view.
+    ''' </summary>
+    Public Class ViewTests
+
+        Private Shared ReadOnly Anfo As New Explosive("ANFO", "ANFO", 850, 3.7, Nothing) With {.Color = Color.Orange}
+        Private Const Size As Integer = 400
+        Private Const Margin As Integer = 20
+
+        ''' <summary>Three vertical holes 10 m long, 2 m apart, in the plane y = y0; a charge from 2 m to 9 m, primed 1 m above its toe.</summary>
+        Private Shared Function NewRing(id As String, y0 As Double) As Ring
+            Dim ring As New Ring(id) With {.plane = New Plane3(New Point3(0, y0, 0), New Vector3(0, 1, 0))}
+            For i As Integer = 0 To 2
+                Dim hole As New Hole("H" & (i + 1), New Polyline({New Point3(i * 2.0, y0, 0), New Point3(i * 2.0, y0, 10)}), 0.045)
+                ring.Holes.Add(hole)
+                Dim charge As New Charge(New Polyline({New Point3(i * 2.0, y0, 2), New Point3(i * 2.0, y0, 9)}), Anfo, 0.04)
+                hole.addCharge(charge)
+                charge.primingPoints.Add(New PrimingPoint(1, charge, Nothing, Nothing, 1, 1))
+            Next
+            Return ring
+        End Function
+
+        ''' <summary>A ring set along y (reference line at x = 2, z = 1) holding rings at y = 0 and y = 3.</summary>
+        Private Shared Function NewRingSet() As AegisRingSet
+            Dim line As New Global.Aegis.AegisPath(New List(Of Point3) From {New Point3(2, -5, 1), New Point3(2, 10, 1)}, Color.Red, "RL", String.Empty)
+            Dim ringSet As New AegisRingSet("Stope 1", AegisRingSet.SourceType.Generated, String.Empty, line)
+            For Each y In {0.0, 3.0}
+                Dim re As New AegisRingEntity(ringSet, NewRing("R" & ringSet.RingEntities.Count + 1, y)) With {.ReferencePoint = New Point3(2, y, 1)}
+                ringSet.RingEntities.Add(re)
+            Next
+            ringSet.SelectedRing = ringSet.RingEntities(0)
+            Return ringSet
+        End Function
+
+        Private Shared Function Fit(Of T As Global.Aegis.CadRenderer2d)(renderer As T) As T
+            renderer.Bounds = New RectangleF(0, 0, Size, Size)
+            renderer.LeftMargin = Margin : renderer.RightMargin = Margin : renderer.TopMargin = Margin : renderer.BottomMargin = Margin
+            Return renderer
+        End Function
+
+        Private Shared Function ScreenOf(renderer As Global.Aegis.SectionRenderer2D, p As Point3) As PointF
+            Return renderer.Viewport.Model2DToScreen(renderer.To2d(p))
+        End Function
+
+        Private Shared Function RingView(re As AegisRingEntity) As Global.Aegis.RingRenderer2D
+            Return Fit(New Global.Aegis.RingRenderer2D(re, Global.Aegis.RingEntityCalculations.GetOffsetViewingPlane(re, 0)))
+        End Function
+
+        Private Shared Function Draw(renderer As Global.Aegis.SectionRenderer2D) As Bitmap
+            Dim bmp As New Bitmap(Size, Size)
+            Using g = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                renderer.Draw(g, True)
+            End Using
+            Return bmp
+        End Function
+
+        <Fact>
+        Public Sub RingViewFindsHolesChargesAndPrimersWhereItDrawsThem()
+            Dim re = NewRingSet().RingEntities(0)
+            Dim view = RingView(re)
+            For Each hole In re.Ring.Holes
+                Dim charge = hole.Charges(0)
+                Dim aboveCharge = ScreenOf(view, hole.Polyline.GetPointOnPolyline(1))
+                Dim inCharge = ScreenOf(view, charge.chargePolyline.GetPointOnPolyline(3))
+                Dim primer = ScreenOf(view, charge.primingPoints(0).Position)
+                Assert.Same(hole, view.GetHoleNearest(aboveCharge.X, aboveCharge.Y))
+                Assert.Same(charge, view.GetChargeNearest(inCharge.X, inCharge.Y))
+                Assert.Same(charge.primingPoints(0), view.GetPrimerNearest(primer.X, primer.Y))
+            Next
+            Dim between = ScreenOf(view, New Point3(1, 0, 5))
+            Assert.Null(view.GetHoleNearest(between.X, between.Y))
+        End Sub
+
+        <Fact>
+        Public Sub RingViewFitsTheRingWithinItsMargins()
+            Dim re = NewRingSet().RingEntities(0)
+            Dim view = RingView(re)
+            Dim inside As New RectangleF(Margin - 1, Margin - 1, Size - 2 * Margin + 2, Size - 2 * Margin + 2)
+            For Each hole In re.Ring.Holes
+                Assert.True(inside.Contains(ScreenOf(view, hole.Collar)))
+                Assert.True(inside.Contains(ScreenOf(view, hole.Toe)))
+            Next
+            ' The fit is tight along one side: the holes span the rectangle's full height.
+            Dim top = ScreenOf(view, re.Ring.Holes(0).Toe).Y, bottom = ScreenOf(view, re.Ring.Holes(0).Collar).Y
+            Assert.InRange(System.Math.Abs(bottom - top), Size - 2 * Margin - 2, Size - 2 * Margin + 2)
+        End Sub
+
+        <Fact>
+        Public Sub HiddenChargesAreNeitherDrawnNorPicked()
+            Dim re = NewRingSet().RingEntities(0)
+            Dim view = RingView(re)
+            Dim p = ScreenOf(view, re.Ring.Holes(1).Charges(0).chargePolyline.GetPointOnPolyline(3))
+            Dim shown = Draw(view).GetPixel(CInt(p.X), CInt(p.Y))
+            view.ShowCharges = False
+            Dim hidden = Draw(view).GetPixel(CInt(p.X), CInt(p.Y))
+            Assert.NotEqual(shown.ToArgb(), hidden.ToArgb())
+            Assert.Null(view.GetChargeNearest(p.X, p.Y))
+            Assert.Null(view.GetPrimerNearest(p.X, p.Y))
+        End Sub
+
+        <Fact>
+        Public Sub PlanAndLongSectionShowEachRingAsItsMarker()
+            Dim ringSet = NewRingSet()
+            Dim r2 = ringSet.RingEntities(1)
+            ' Plan 4 m above the reference line (z = 5): the ring at y = 3 is the line y = 3.
+            Dim plan = Fit(New Global.Aegis.StopeRenderer2D(ringSet.GetPlaneFromElevationOffset(4, Global.Aegis.StopeLayoutControl.ViewType.PlanView, 0), ringSet.RingEntities))
+            Dim p = ScreenOf(plan, New Point3(2, 3, 5))
+            Assert.Same(r2, plan.GetRingNearest(CInt(p.X), CInt(p.Y)))
+            ' Long section 1 m beside the reference line (x = 3): the ring at y = 3 is the upright line y = 3.
+            Dim section = Fit(New Global.Aegis.StopeRenderer2D(ringSet.GetPlaneFromElevationOffset(1, Global.Aegis.StopeLayoutControl.ViewType.LongSection, 0), ringSet.RingEntities))
+            p = ScreenOf(section, New Point3(3, 3, 5))
+            Assert.Same(r2, section.GetRingNearest(CInt(p.X), CInt(p.Y)))
+            p = ScreenOf(section, New Point3(3, 1.5, 5))
+            Assert.Null(section.GetRingNearest(CInt(p.X), CInt(p.Y)))
+        End Sub
+
+        <Fact>
+        Public Sub RingViewSettingChangedOnTheRingSetReachesTheView()
+            Dim ringSet = NewRingSet()
+            Dim settings As New Global.Aegis.GlobalSettings()
+            settings.InteractionObject.ActiveStope = ringSet
+            Dim coordinator As New Global.Aegis.RingRendererDisplaySettingsCoordinator(settings)
+            Dim updates As Integer = 0
+            AddHandler coordinator.RingRendererDisplaySettingsUpdated, Sub(s) updates += 1
+            Dim view = RingView(ringSet.RingEntities(0))
+            view.RendererDisplaySettings = coordinator.RendererDisplaySettings
+
+            ringSet.DisplaySettings.RingViewDisplaySettings.GridDisplaySettings.ShowGridLines = True
+            Assert.True(updates > 0)
+            Assert.True(view.RendererDisplaySettings.GridDisplaySettings.ShowGridLines)
+            Dim withGrid = Draw(view)
+            ringSet.DisplaySettings.RingViewDisplaySettings.GridDisplaySettings.ShowGridLines = False
+            Dim withoutGrid = Draw(view)
+            Assert.True(CountDifferentPixels(withGrid, withoutGrid) > 0)
+        End Sub
+
+        Private Shared Function CountDifferentPixels(a As Bitmap, b As Bitmap) As Integer
+            Dim n As Integer = 0
+            For x As Integer = 0 To a.Width - 1 Step 2
+                For y As Integer = 0 To a.Height - 1 Step 2
+                    If a.GetPixel(x, y).ToArgb() <> b.GetPixel(x, y).ToArgb() Then n += 1
+                Next
+            Next
+            Return n
+        End Function
+
+    End Class
+
+End Namespace
