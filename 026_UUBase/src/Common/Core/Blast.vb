@@ -15,8 +15,8 @@ Namespace Common.Core
     Public MustInherit Class Blast
         Implements INotifyPropertyChanged
 
-        ''' <summary>The version of what WriteToStream writes.</summary>
-        Private Const StreamVersion As Integer = 5
+        ''' <summary>The version of what WriteToStream writes; 6 adds the sequencing and timing parameters.</summary>
+        Private Const StreamVersion As Integer = 6
 
         Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
@@ -60,9 +60,9 @@ Namespace Common.Core
         End Property
 
         ''' <summary>The sequencing parameters of the blast (the ring generator's), Nothing when not set.</summary>
-        Public Property SequencingParameters As Object
+        Public Property SequencingParameters As RingGeneration.SequencingParameters
         ''' <summary>The timing parameters of the blast (the ring generator's), Nothing when not set.</summary>
-        Public Property TimingParameters As Object
+        Public Property TimingParameters As RingGeneration.TimingParameters
 
         ''' <summary>True while the charges are timed from the timing parameters, False once timed by hand.</summary>
         Public Property AutomaticTiming As Boolean
@@ -275,7 +275,12 @@ Namespace Common.Core
                 writer.Write(w IsNot Nothing)
                 If w IsNot Nothing Then writer.Write(w.xM) : writer.Write(w.N)
             Next
+            writer.Write(SequencingParameters IsNot Nothing)
             writer.Flush()
+            If SequencingParameters IsNot Nothing Then SequencingParameters.writeToStream(outputStream, saveAsReleaseVersion)
+            writer.Write(TimingParameters IsNot Nothing)
+            writer.Flush()
+            If TimingParameters IsNot Nothing Then TimingParameters.writeToStream(outputStream, saveAsReleaseVersion)
         End Sub
 
         ''' <summary>Reads what WriteToStream wrote and returns its version; a newer version is refused.</summary>
@@ -296,6 +301,10 @@ Namespace Common.Core
                     distributions(i) = New Weibull(xM, reader.ReadDouble())
                 End If
             Next
+            If version >= 6 Then
+                SequencingParameters = If(reader.ReadBoolean(), New RingGeneration.SequencingParameters(inputStream), Nothing)
+                TimingParameters = If(reader.ReadBoolean(), New RingGeneration.TimingParameters(inputStream), Nothing)
+            End If
             OreDistribution = distributions(0)
             HostRockDistribution = distributions(1)
             If distributions(0) IsNot Nothing AndAlso distributions(1) IsNot Nothing Then

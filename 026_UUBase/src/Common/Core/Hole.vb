@@ -88,11 +88,11 @@ Namespace Common.Core
 
         ''' <summary>The drilling parameters that differ for this hole from its ring's, Nothing when none.</summary>
         <Browsable(False)>
-        Public Property DrillingParameters As Object
+        Public Property DrillingParameters As RingGeneration.DrillingParameters
 
         ''' <summary>The loading parameters that differ for this hole from its ring's, Nothing when none.</summary>
         <Browsable(False)>
-        Public Property LoadingParameters As Object
+        Public Property LoadingParameters As RingGeneration.LoadingParameters
 
         Public Property Planned As HoleLine
             Get

@@ -46,7 +46,7 @@ Namespace Common.Core
                 ms.Position = 0
                 Dim reader As New BinaryReader(ms)
                 Dim read = RingSerialization.ProductTable.Read(reader)
-                Return RingSerialization.ReadHole(reader, read)
+                Return RingSerialization.ReadHole(reader, read, RingSerialization.StreamVersion)
             End Using
         End Function
 

@@ -173,4 +173,41 @@ Namespace Common.Core
 
     End Class
 
+    ''' <summary>
+    ''' A set of priming rules as the rules grid saves and compares it: two lists are equal when
+    ''' they hold rules of the same values in the same order.
+    ''' </summary>
+    Public Class PrimingRuleList
+
+        Public Sub New(rules As List(Of PrimingRule))
+            Me.Rules = If(rules, New List(Of PrimingRule))
+        End Sub
+
+        Public ReadOnly Property Rules As List(Of PrimingRule)
+
+        ''' <summary>A list of copies of the rules.</summary>
+        Public Function Clone() As PrimingRuleList
+            Return New PrimingRuleList(Rules.Select(Function(r) r.Clone()).ToList())
+        End Function
+
+        Private Shared Function SameRule(a As PrimingRule, b As PrimingRule) As Boolean
+            If a Is Nothing OrElse b Is Nothing Then Return a Is b
+            Return a.Enabled = b.Enabled AndAlso a.Distance.Equals(b.Distance) AndAlso a.MinChargeLength.Equals(b.MinChargeLength) AndAlso
+                a.MaxChargeLength.Equals(b.MaxChargeLength) AndAlso a.MeasurementType = b.MeasurementType AndAlso
+                a.ReferencePoint = b.ReferencePoint AndAlso Object.Equals(a.Unit, b.Unit) AndAlso
+                Object.Equals(a.Primer, b.Primer) AndAlso Object.Equals(a.Detonator, b.Detonator)
+        End Function
+
+        Public Overrides Function Equals(obj As Object) As Boolean
+            Dim other = TryCast(obj, PrimingRuleList)
+            If other Is Nothing OrElse other.Rules.Count <> Rules.Count Then Return False
+            Return Enumerable.Range(0, Rules.Count).All(Function(i) SameRule(Rules(i), other.Rules(i)))
+        End Function
+
+        Public Overrides Function GetHashCode() As Integer
+            Return Rules.Count
+        End Function
+
+    End Class
+
 End Namespace

@@ -9,7 +9,8 @@ Namespace Common.Core
     ''' </summary>
     Public Module RingSerialization
 
-        Private Const StreamVersion As Integer = 1
+        ''' <summary>Version 2 adds each hole's own drilling and loading parameters.</summary>
+        Friend Const StreamVersion As Integer = 2
 
         ''' <summary>The products a ring's charges use, each written once and named by its place.</summary>
         Public Class ProductTable
@@ -111,9 +112,9 @@ Namespace Common.Core
                 fixedPivots.Add(New Pivot(New Point2(x, y), reader.ReadInt32()))
             Next
             ring.FixedPivots = If(hasFixed, fixedPivots, Nothing)
-            ring.Holes.AddRange(ReadHoles(reader, products))
-            ring.UnDrilledHoles.AddRange(ReadHoles(reader, products))
-            If reader.ReadBoolean() Then ring.Slot = ReadSlot(reader, products)
+            ring.Holes.AddRange(ReadHoles(reader, products, version))
+            ring.UnDrilledHoles.AddRange(ReadHoles(reader, products, version))
+            If reader.ReadBoolean() Then ring.Slot = ReadSlot(reader, products, version)
             Return ring
         End Function
 
@@ -177,10 +178,10 @@ Namespace Common.Core
             Next
         End Sub
 
-        Private Function ReadHoles(reader As BinaryReader, products As ProductTable) As List(Of Hole)
+        Private Function ReadHoles(reader As BinaryReader, products As ProductTable, version As Integer) As List(Of Hole)
             Dim list As New List(Of Hole)
             For i = 1 To reader.ReadInt32()
-                list.Add(ReadHole(reader, products))
+                list.Add(ReadHole(reader, products, version))
             Next
             Return list
         End Function
@@ -212,9 +213,15 @@ Namespace Common.Core
                     writer.Write(products.IndexOf(p.Primer)) : writer.Write(products.IndexOf(p.Detonator))
                 Next
             Next
+            writer.Write(h.DrillingParameters IsNot Nothing)
+            writer.Flush()
+            If h.DrillingParameters IsNot Nothing Then h.DrillingParameters.writeToStream(writer.BaseStream, calmeZo.Aegis.Base.Version.MostRecent)
+            writer.Write(h.LoadingParameters IsNot Nothing)
+            writer.Flush()
+            If h.LoadingParameters IsNot Nothing Then h.LoadingParameters.writeToStream(writer.BaseStream, calmeZo.Aegis.Base.Version.MostRecent)
         End Sub
 
-        Friend Function ReadHole(reader As BinaryReader, products As ProductTable) As Hole
+        Friend Function ReadHole(reader As BinaryReader, products As ProductTable, version As Integer) As Hole
             Dim h As New Hole() With {.Id = reader.ReadString(), .Planned = ReadLine(reader)}
             If reader.ReadBoolean() Then h.Surveyed = ReadLine(reader)
             h.Breakthrough = reader.ReadBoolean()
@@ -237,6 +244,10 @@ Namespace Common.Core
                 Next
                 h.Charges.Add(c)
             Next
+            If version >= 2 Then
+                If reader.ReadBoolean() Then h.DrillingParameters = New RingGeneration.DrillingParameters(reader.BaseStream)
+                If reader.ReadBoolean() Then h.LoadingParameters = New RingGeneration.LoadingParameters(reader.BaseStream)
+            End If
             Return h
         End Function
 
@@ -275,7 +286,7 @@ Namespace Common.Core
             Next
         End Sub
 
-        Private Function ReadSlot(reader As BinaryReader, products As ProductTable) As Slot
+        Private Function ReadSlot(reader As BinaryReader, products As ProductTable, version As Integer) As Slot
             Dim s As New Slot() With {.Id = reader.ReadString(), .Index = reader.ReadInt32(), .ErrorData = reader.ReadString()}
             If reader.ReadBoolean() Then
                 Dim o = ReadPoint(reader), u = ReadVector(reader)
@@ -289,7 +300,7 @@ Namespace Common.Core
                 Next
                 s.Boundary = New PathF(points)
             End If
-            s.Holes.AddRange(ReadHoles(reader, products))
+            s.Holes.AddRange(ReadHoles(reader, products, version))
             For Each mapping In {s.SequenceMapping, s.SlotPatternHoleIndexMapping}
                 For i = 1 To reader.ReadInt32()
                     Dim index = reader.ReadInt32()

@@ -30,6 +30,7 @@ Namespace Common.Core
         Private _crackVelocity, _fractureIndex As Double
         Private _bulkModulus, _shearModulus, _youngsModulus, _poissonsRatio As Double
         Private _jrc, _rmr, _rqd As Double
+        Private _inSituBlockSize, _blockSizeVariance As Double
 
         Public Sub New()
             _jrc = Double.NaN : _rmr = Double.NaN : _rqd = Double.NaN
@@ -304,6 +305,26 @@ Namespace Common.Core
             End Set
         End Property
 
+        ''' <summary>The mean size (m) of the blocks the rock's joints cut it into in place.</summary>
+        Public Property InSituBlockSize As Double
+            Get
+                Return _inSituBlockSize
+            End Get
+            Set(value As Double)
+                SetField(_inSituBlockSize, value, NameOf(InSituBlockSize))
+            End Set
+        End Property
+
+        ''' <summary>How widely the in-situ block sizes spread about their mean.</summary>
+        Public Property BlockSizeVariance As Double
+            Get
+                Return _blockSizeVariance
+            End Get
+            Set(value As Double)
+                SetField(_blockSizeVariance, value, NameOf(BlockSizeVariance))
+            End Set
+        End Property
+
         ''' <summary>
         ''' Derives from the density and wave velocities the elastic moduli (G = ρVs²,
         ''' ν = (Vp² − 2Vs²) / (2(Vp² − Vs²)), E = 2G(1 + ν), K = ρ(Vp² − 4/3·Vs²)), the crack
@@ -400,6 +421,13 @@ Namespace Common.Core
             Return DirectCast(MyBase.Clone(), Rock)
         End Function
 
+        ''' <summary>Version 2 adds the in-situ block size and its variance.</summary>
+        Protected Overrides ReadOnly Property FieldsVersion As Integer
+            Get
+                Return 2
+            End Get
+        End Property
+
         Protected Overrides Sub WriteFields(writer As BinaryWriter)
             For Each s In {_name, _rockAlias, _rockType, _dataSource, _comments}
                 writer.WriteText(s)
@@ -409,7 +437,8 @@ Namespace Common.Core
             writer.WriteDataSet(_sWaveDataSet)
             For Each v In {_specificDensity, _staticCompressiveStrength, _staticTensileStrength, _dynamicCompressiveStrength, _dynamicTensileStrength,
                            _insituCompressiveStrength, _insituTensileStrength, _crackVelocity, _fractureIndex,
-                           _bulkModulus, _shearModulus, _youngsModulus, _poissonsRatio, _jrc, _rmr, _rqd}
+                           _bulkModulus, _shearModulus, _youngsModulus, _poissonsRatio, _jrc, _rmr, _rqd,
+                           _inSituBlockSize, _blockSizeVariance}
                 writer.Write(v)
             Next
         End Sub
@@ -426,6 +455,7 @@ Namespace Common.Core
             _bulkModulus = reader.ReadDouble() : _shearModulus = reader.ReadDouble() : _youngsModulus = reader.ReadDouble()
             _poissonsRatio = reader.ReadDouble()
             _jrc = reader.ReadDouble() : _rmr = reader.ReadDouble() : _rqd = reader.ReadDouble()
+            If version >= 2 Then _inSituBlockSize = reader.ReadDouble() : _blockSizeVariance = reader.ReadDouble()
         End Sub
 
     End Class

@@ -140,14 +140,19 @@ Namespace UUBase.CoreEntities
             blast.HostRockVolumeBroken = 20
             blast.OreDistribution = New Global.UUBase.Common.Distributions.Weibull(0.3, 1.2)
             blast.HostRockDistribution = New Global.UUBase.Common.Distributions.Weibull(0.5, 1.0)
+            blast.SequencingParameters = New Global.UUBase.RingGeneration.SequencingParameters() With {.DeckOrder = 2}
+            blast.TimingParameters = New Global.UUBase.RingGeneration.TimingParameters() With {.InterholeDelay = 0.025}
             Using ms As New IO.MemoryStream()
                 blast.Save(ms)
                 ms.Position = 0
                 Dim read As New TestBlast(New List(Of Ring), -1)
-                Assert.Equal(5, read.Load(ms))
+                Assert.Equal(6, read.Load(ms))
                 Assert.Equal("B1", read.Id)
                 Assert.Equal(120.0, read.TotalVolumeBroken)
                 Assert.IsType(Of Global.UUBase.Common.Distributions.DoubleWeibull)(read.TotalDistribution)
+                ' Editing the blast again and retiming its charges go on from the parameters it was made with.
+                Assert.Equal(2, read.SequencingParameters.DeckOrder)
+                Assert.Equal(0.025, read.TimingParameters.InterholeDelay)
             End Using
         End Sub
 

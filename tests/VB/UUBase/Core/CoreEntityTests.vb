@@ -139,6 +139,8 @@ Namespace UUBase.CoreEntities
             Dim ring = VerticalRing()
             Dim hole = HoleFactory.NewStraightHole("H1", New Point3(0, 0, 0), New Point3(0, 0, 15), 0.045, False)
             hole.PivotPoint = New Point3(0, -0.5, -1)
+            ' A hole set to ignore contacts keeps its own drilling parameters, and is redrilled by them.
+            hole.DrillingParameters = New Global.UUBase.RingGeneration.DrillingParameters() With {.IgnoreContacts = True}
             ring.Holes.Add(hole)
             Dim explosive = TestExplosive()
             Dim charge As New Charge(New Polyline(), explosive, 0.045)
@@ -167,6 +169,8 @@ Namespace UUBase.CoreEntities
             Assert.Equal("25", read.Holes(0).GetTimingsString(Nothing, Global.UUBase.Common.Sorting.TableSortOptions.RingDelayTypeFilter.Timing))
             Assert.Equal(String.Empty, read.Holes(0).GetTimingsString(Nothing, Global.UUBase.Common.Sorting.TableSortOptions.RingDelayTypeFilter.NotShown))
             Assert.Equal(1, read.GetPivotCount())
+            Assert.True(read.Holes(0).DrillingParameters.IgnoreContacts)
+            Assert.Null(read.Holes(0).LoadingParameters)
         End Sub
 
     End Class

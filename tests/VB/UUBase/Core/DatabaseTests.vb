@@ -24,12 +24,15 @@ Namespace UUBase.CoreEntities
             Dim file = TempPath()
             Try
                 Dim db = Global.UUBase.DefaultDatabase.DefaultDatabaseContent.Create(file)
+                db.Rocks.Items(0).InSituBlockSize = 0.8
+                db.Rocks.Items(0).BlockSizeVariance = 0.3
                 db.Save()
                 Dim read As New CompressedFlatFileRepositoryService(file)
                 read.Load()
                 Assert.False(read.IsDirty)
                 Assert.Equal(db.Explosives.Items, read.Explosives.Items)
                 Assert.Equal(db.Rocks.Items, read.Rocks.Items)
+                Assert.Equal(0.8, read.Rocks.Items(0).InSituBlockSize)
                 Assert.Equal(db.DrillRigs.Items, read.DrillRigs.Items)
                 Assert.Equal(db.Detonators.Items, read.Detonators.Items)
                 Assert.Equal(db.Primers.Items, read.Primers.Items)

@@ -61,6 +61,30 @@ Namespace UUBase.Math
             Assert.True(Double.NaN.isNanOrZero())
         End Sub
 
+        <Fact>
+        Public Sub GridValueTypedInItsDisplayUnitIsKeptInTheBaseUnit()
+            Dim value As New DoubleWithUnit(New LengthConverter(Length.Unit.Meter, Length.Unit.Foot), LengthConverter.IDX_inch)
+            value.DisplayValue = 12
+            Assert.Equal(0.3048, value.BaseValue, 9)
+            value.BaseValue = 1
+            Assert.Equal(1 / 0.0254, value.DisplayValue, 9)
+        End Sub
+
+        <Fact>
+        Public Sub CostCopiedAsTextPastesBackAndSurvivesTheStream()
+            Dim price As New CostUnitValue(12.5, Cost.unit.per_kg)
+            Assert.Equal(price, CType(price.ToString(), CostUnitValue))
+            Assert.Equal(Cost.unit.per_short_ton, Cost.ParseString(Cost.getName(Cost.unit.per_short_ton)))
+            Assert.Throws(Of InvalidCastException)(Function() CType("12.5 per parsec", CostUnitValue))
+            Assert.Throws(Of FormatException)(Function() Cost.ParseString("per parsec"))
+
+            Using ms As New IO.MemoryStream()
+                price.Write(ms, calmeZo.Aegis.Base.Version.MostRecent)
+                ms.Position = 0
+                Assert.Equal(price, New CostUnitValue(ms))
+            End Using
+        End Sub
+
     End Class
 
 End Namespace

@@ -55,6 +55,24 @@ Namespace UUBase.SaveFormat
         End Sub
 
         <Fact>
+        Public Sub PrimingRulesReadBackFromTheirJsonAndAnEditIsSeen()
+            Dim primer As New Global.UUBase.Common.Core.Primer("P", "Booster", 0.1, 0.04, 0.4)
+            Dim rules As New Global.UUBase.Common.Core.PrimingRuleList(New List(Of Global.UUBase.Common.Core.PrimingRule) From {
+                New Global.UUBase.Common.Core.PrimingRule() With {.Distance = 0.5, .Primer = primer},
+                New Global.UUBase.Common.Core.PrimingRule() With {.Distance = 20, .Unit = Global.UUBase.Common.Math.Units.Percent.Unit.Percent,
+                    .MeasurementType = Global.UUBase.Common.Core.PrimingRule.MeasurementTypes.Relative}})
+            Dim json = JSONHelper.Serialize(Global.UUBase.Serialization.PrimingRuleListDP.GetDataPackage(rules), JSONHelper.DefaultJSONSerializationSettingsDefaultAndNullValues())
+            Dim read = Global.UUBase.Serialization.PrimingRuleListDP.LoadFromDataPackage(JSONHelper.Deserialize(Of Global.UUBase.Serialization.PrimingRuleListDP)(json))
+            Assert.Equal(rules, read)
+            Assert.IsType(Of Global.UUBase.Common.Math.Units.Percent.Unit)(read.Rules(1).Unit)
+            Assert.Equal(primer.GUID, read.Rules(0).Primer.GUID)
+
+            Dim snapshot = read.Clone()
+            read.Rules(1).Distance = 25
+            Assert.NotEqual(snapshot, read)
+        End Sub
+
+        <Fact>
         Public Sub FileThatDoesNotReadIsRefused()
             ' A package naming a type that the binder doesn't register is not rebuilt.
             Dim file = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".json")

@@ -1,3 +1,9 @@
+Imports System.ComponentModel
+Imports System.Globalization
+Imports System.IO
+Imports calmeZo.Utilities.Serialization.Binary
+Imports UUBase.Common.Core.Interfaces
+
 Namespace Common.Math.Units
 
     ''' <summary>The units of costs per quantity: per length, per mass or per piece.</summary>
@@ -32,6 +38,113 @@ Namespace Common.Math.Units
 
         Public Shared Function getName(u As unit) As String
             Return UnitNames(u)
+        End Function
+
+        ''' <summary>The unit a text names, as getName writes it or as the enumeration does ("per kg", "per_kg"), in any case.</summary>
+        Public Shared Function ParseString(text As String) As unit
+            Dim t = If(text, String.Empty).Trim()
+            For Each u As unit In [Enum].GetValues(GetType(unit))
+                If String.Equals(t, getName(u), StringComparison.OrdinalIgnoreCase) OrElse String.Equals(t, u.ToString(), StringComparison.OrdinalIgnoreCase) Then Return u
+            Next
+            Throw New FormatException(String.Format("'{0}' names no cost unit.", text))
+        End Function
+
+    End Class
+
+End Namespace
+
+Namespace Common.Math
+
+    ''' <summary>
+    ''' A cost: an amount per one of the cost units (per kg, per metre, per detonator ...). Its text
+    ''' is the amount and the unit's name ("12.5 per kg"), and such a text converts back to a cost.
+    ''' </summary>
+    Public Class CostUnitValue
+        Implements INotifyPropertyChanged, IStreamable
+
+        Private Const StreamVersion As Integer = 1
+
+        Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
+
+        Private _value As Double
+        Private _unit As Units.Cost.unit
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(value As Double, unit As Units.Cost.unit)
+            _value = value
+            _unit = unit
+        End Sub
+
+        ''' <summary>A cost read from a stream written by Write.</summary>
+        Public Sub New(inputStream As Stream)
+            Read(inputStream)
+        End Sub
+
+        Public Property Value As Double
+            Get
+                Return _value
+            End Get
+            Set(value As Double)
+                If value.Equals(_value) Then Return
+                _value = value
+                RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(NameOf(Me.Value)))
+            End Set
+        End Property
+
+        Public Property Unit As Units.Cost.unit
+            Get
+                Return _unit
+            End Get
+            Set(value As Units.Cost.unit)
+                If value = _unit Then Return
+                _unit = value
+                RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(NameOf(Unit)))
+            End Set
+        End Property
+
+        Public Sub Write(outputStream As Stream, saveAsReleaseVersion As calmeZo.Aegis.Base.Version) Implements IStreamable.Write
+            ' Not disposed: that would close the caller's stream.
+            Dim writer As New BinaryWriter(outputStream)
+            writer.Write(StreamVersion)
+            writer.Write(_value)
+            writer.Write(CInt(_unit))
+            writer.Flush()
+        End Sub
+
+        Public Sub Read(inputStream As Stream) Implements IStreamable.Read
+            Dim reader As New BinaryReader(inputStream)
+            VersionHelpers.CheckVersion(StreamVersion, reader.ReadInt32(), NameOf(CostUnitValue))
+            _value = reader.ReadDouble()
+            _unit = CType(reader.ReadInt32(), Units.Cost.unit)
+        End Sub
+
+        Public Overrides Function ToString() As String
+            Return _value.ToString(CultureInfo.CurrentCulture) & " " & Units.Cost.getName(_unit)
+        End Function
+
+        ''' <summary>The cost a text written as ToString writes it stands for.</summary>
+        Public Shared Narrowing Operator CType(text As String) As CostUnitValue
+            Dim t = If(text, String.Empty).Trim()
+            Dim split = t.IndexOf(" "c)
+            Dim value As Double
+            If split > 0 AndAlso Double.TryParse(t.Substring(0, split), NumberStyles.Float, CultureInfo.CurrentCulture, value) Then
+                Try
+                    Return New CostUnitValue(value, Units.Cost.ParseString(t.Substring(split + 1)))
+                Catch ex As FormatException
+                End Try
+            End If
+            Throw New InvalidCastException(String.Format("'{0}' is no cost.", text))
+        End Operator
+
+        Public Overrides Function Equals(obj As Object) As Boolean
+            Dim other = TryCast(obj, CostUnitValue)
+            Return other IsNot Nothing AndAlso _value.Equals(other._value) AndAlso _unit = other._unit
+        End Function
+
+        Public Overrides Function GetHashCode() As Integer
+            Return _value.GetHashCode() Xor _unit.GetHashCode()
         End Function
 
     End Class
