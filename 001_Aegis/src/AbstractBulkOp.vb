@@ -24,7 +24,7 @@ Public MustInherit Class AbstractBulkOp
 
             BulkOpInRing(kv.Key, kv.Value)
             ' redraw
-            If kv.Key.EditState <> RingEntity.EditStates.None Then
+            If kv.Key.EditState <> RingEntity.EditStates.Unedited Then
                 kv.Key.notifyGeometryChange()
             End If
         Next
@@ -70,14 +70,14 @@ Public MustInherit Class AbstractBulkOp
         End If
         If checkedItem.CheckedCharges.Count > 0 Then
             If BulkOpCharges(selected_re, checkedItem.CheckedCharges.ToArray) > 0 Then
-                If selected_re.EditState = RingEntity.EditStates.None Then
+                If selected_re.EditState = RingEntity.EditStates.Unedited Then
                     selected_re.EditState = RingEntity.EditStates.Charges
                 End If
             End If
         End If
         If checkedItem.CheckedPrimingPoints.Count > 0 Then
             If BulkOpPrimePoints(selected_re, checkedItem.CheckedPrimingPoints.ToArray) > 0 Then
-                If selected_re.EditState = RingEntity.EditStates.None Then
+                If selected_re.EditState = RingEntity.EditStates.Unedited Then
                     selected_re.EditState = RingEntity.EditStates.Primers
                 End If
             End If

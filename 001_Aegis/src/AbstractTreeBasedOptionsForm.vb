@@ -9,6 +9,23 @@ Public Class AbstractTreeBasedOptionsForm
 
     Protected _subSections As List(Of AbstractTreeBasedOptionsSection)
 
+    Public Sub New()
+        Me.New(Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' An options window: a tree of its sections' pages beside the page chosen. Closing it with
+    ''' changes not kept asks first; only one options window is open at a time.
+    ''' </summary>
+    Public Sub New(global_settings As GlobalSettings)
+        MyBase.New(global_settings)
+        InitializeComponent()
+        _subSections = New List(Of AbstractTreeBasedOptionsSection)
+        AddHandler FormClosing, AddressOf OnFormClosing
+        AddHandler Load, AddressOf OnFormLoad
+        AddHandler HelpButtonClicked, AddressOf OnOptionsForm_HelpRequested
+    End Sub
+
     ''' <summary>
     ''' Tree nodes are added in list order.
     ''' </summary>
@@ -105,11 +122,11 @@ Public Class AbstractTreeBasedOptionsForm
 
 
 
-    Private Sub OnFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
+    Private Sub OnFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         ' Closing is cancelled only for a non-OK close with a dirty section where the user does
-        ' not pick Button1. The count drops only when the close goes ahead, so a cancelled close
+        ' not pick Discard. The count drops only when the close goes ahead, so a cancelled close
         ' keeps the form counted as open.
-        If DialogResult <> System.Windows.Forms.DialogResult.OK AndAlso _subSections.Any(Function(section) section.IsDirty) AndAlso CustomMessageBox.ShowDiscardChangesDialog(Me, Me.Text).Result <> ButtonPressed.Button1 Then
+        If DialogResult <> System.Windows.Forms.DialogResult.OK AndAlso _subSections.Any(Function(section) section.IsDirty) AndAlso CustomMessageBox.ShowDiscardChangesDialog(Me, Me.Text).Result <> ButtonPressed.Discard Then
             e.Cancel = True
         ElseIf _Number_Instances > 0 Then
             _Number_Instances -= 1

@@ -12,6 +12,25 @@ Public Class AbstractTreeBasedOptionsSection
 
     Private _isDirty As Boolean
 
+    Public Sub New()
+        InitializeComponent()
+        _subSections = New List(Of AbstractTreeBasedOptionsSection)
+    End Sub
+
+    ''' <summary>
+    ''' A page that edits settings: a copy is kept to go back to (Revert), and any change inside
+    ''' them marks the page dirty.
+    ''' </summary>
+    Protected Sub New(global_settings As GlobalSettings, settings As UUBase.Common.Core.Interfaces.IBindableObject)
+        Me.New()
+        _global = global_settings
+        _settings = settings
+        If settings IsNot Nothing Then
+            _backup = settings.Clone()
+            settings.AddNestedPropertyChangedHandlers(AddressOf OnPropertyChanged)
+        End If
+    End Sub
+
     Public ReadOnly Property IsDirty As Boolean
         Get
             Return _isDirty
@@ -83,7 +102,7 @@ Public Class AbstractTreeBasedOptionsSection
         ' Every sub-section is re-scanned on each call. The Contains checks stop tabs and panels
         ' from earlier sections being added twice.
         For Each ss As AbstractTreeBasedOptionsSection In _subSections
-            For Each tab In ss.GetAllSuperTabs
+            For Each tab As SuperTabItem In ss.GetAllSuperTabs
                 If Not Me.tabs.Tabs.Contains(tab) Then
                     Me.tabs.Tabs.Add(tab)
                 End If

@@ -76,6 +76,10 @@ Public MustInherit Class AbstractVolumeGenerationController
         Public Property Message As String
         Public Property Percentage As Integer
 
+        Public Sub New(message As String, percentage As Integer)
+            Me.Message = message
+            Me.Percentage = percentage
+        End Sub
     End Class
     Public Event ProgressUpdated(sender As Object, e As ProgressUpdatedEventargs)
 
@@ -84,6 +88,10 @@ Public MustInherit Class AbstractVolumeGenerationController
         Public Property Message As String
         Public Property Exception As Exception
 
+        Public Sub New(message As String, exception As Exception)
+            Me.Message = message
+            Me.Exception = exception
+        End Sub
     End Class
     Public Event ProcessErrorOccurred(sender As Object, e As ProcessErrorEventargs)
     Protected Sub OnProcessErrorOccurred(ByVal m As String, ByVal ex As Exception)

@@ -22,7 +22,7 @@ Partial Public Class ActiveObjectProperties
     Public Sub SourceObjectChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
         Select Case EnumerationComboBox1.SelectedIndex
             Case ObjectLevel.Hole
-                Me.AdvPropertyGrid1.SelectedObject = mActiveProject(True)
+                Me.AdvPropertyGrid1.SelectedObject = mActiveProject.ActiveHole(True)
             Case ObjectLevel.Ring
                 ' Reads through ActiveRingEntity without a check, so a ring entity must be active.
                 Me.AdvPropertyGrid1.SelectedObject = mActiveProject.ActiveRingEntity.Ring
@@ -44,7 +44,7 @@ Partial Public Class ActiveObjectProperties
 
     Private Sub EnumerationComboBox1_SelectedIndexChanged(sender As Object)
         If EnumerationComboBox1.SelectedIndex = 0 Then
-            Me.AdvPropertyGrid1.SelectedObject = mActiveProject(True)
+            Me.AdvPropertyGrid1.SelectedObject = mActiveProject.ActiveHole(True)
         End If
     End Sub
 

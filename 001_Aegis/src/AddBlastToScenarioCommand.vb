@@ -14,6 +14,12 @@ Public Class AddBlastToScenarioCommand
 
     End Sub
 
+    ''' <summary>Adds the blast to the scenario; it becomes the active blast when the scenario has none.</summary>
+    Public Sub New(blast As Blast, scenario As Scenario)
+        myBlast = blast
+        myScenario = scenario
+    End Sub
+
     Public Overrides ReadOnly Property CommandName As String
         Get
             Return My.Resources.UI_Strings.str_AddBlast
@@ -24,7 +30,8 @@ Public Class AddBlastToScenarioCommand
     ''' Nothing to back up: undo only removes the blast this command added.
     ''' </summary>
     Protected Overrides Sub InternalBackup()
-
+        ' Undo gives the scenario back the blast that was active before.
+        myPreviouslyActivatedBlast = myScenario.ActiveBlast
     End Sub
 
     Protected Overrides Sub InternalExecute(Optional token As System.Threading.CancellationToken = Nothing)

@@ -33,7 +33,7 @@ Public Class AddPlaneToProjectCommand
     End Enum
 
     Public Sub Undo() Implements IUndoableCommand.Undo
-        If Not CanUndo() Then Throw New Exception(ErrorMessages.ErrorOnUndo)
+        If Not CanUndo() Then Throw New Exception(My.Resources.UI_Strings.ErrorOnUndo)
         _project.CADPlanes.Remove(_plane)
     End Sub
 
@@ -43,7 +43,7 @@ Public Class AddPlaneToProjectCommand
     End Sub
 
     Public Sub Execute() Implements ICommand.Execute
-        If Not CanExecute() Then Throw New Exception(ErrorMessages.ErrorOnExecute)
+        If Not CanExecute() Then Throw New Exception(My.Resources.UI_Strings.ErrorOnExecute)
         _project.CADPlanes.Add(_plane)
     End Sub
 

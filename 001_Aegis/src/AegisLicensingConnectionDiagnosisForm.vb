@@ -46,9 +46,14 @@ Public Class AegisLicensingConnectionDiagnosisForm : Inherits ChildFormSuperClas
 
 #End Region
 
+    Public Sub New(globalSettings As GlobalSettings)
+        InitializeComponent()
+        _global = globalSettings
+    End Sub
+
 #Region "Private Methods"
 
-    Private Sub ShowMessage(sender As Object, e As SimpleMessageEventArgs)
+    Private Sub ShowMessage(sender As Object, e As SimpleMessageEventArgs) Handles ConnectionDiagnosticsStep.DisplayErrorTextRequest, CheckoutResultsStep.LicensesCheckedOut
 
         ' A blank message hides the label and keeps its old text.
         If Not String.IsNullOrWhiteSpace(e.Message) Then
@@ -64,7 +69,7 @@ Public Class AegisLicensingConnectionDiagnosisForm : Inherits ChildFormSuperClas
 
     End Sub
 
-    Private Sub DiagnosticPassed(sender As Object, e As EventArgs)
+    Private Sub DiagnosticPassed(sender As Object, e As EventArgs) Handles ConnectionDiagnosticsStep.RegistrationCompleted
 
         Logger.Debug("-=-=-  Diagnostic Passed Entry -=-=-")
 
@@ -79,7 +84,7 @@ Public Class AegisLicensingConnectionDiagnosisForm : Inherits ChildFormSuperClas
 
     End Sub
 
-    Private Sub DiagnosticFailed(sender As Object, e As SimpleMessageEventArgs)
+    Private Sub DiagnosticFailed(sender As Object, e As SimpleMessageEventArgs) Handles CheckoutResultsStep.DisplayErrorTextRequest
 
         If Not String.IsNullOrWhiteSpace(e.Message) Then
 
@@ -93,8 +98,8 @@ Public Class AegisLicensingConnectionDiagnosisForm : Inherits ChildFormSuperClas
 
         Logger.Debug("-=-=-  Diagnostic Failed Entry -=-=-")
         Logger.Debug("License checkout process failed")
-        Logger.Debug("Is Designer Available: {0}", calmeZo.Licensing.Client.Services.LicensingService.Client.IsDesignerAvailable())
-        Logger.Debug("Is Analyzer Available: {0}", calmeZo.Licensing.Client.Services.LicensingService.Client.IsAnalyzerAvailable())
+        Logger.Debug("Is Designer Available: {0}", calmeZo.Licensing.Client.Services.LicensingService.Client.HasAnalyzerOrDesignerOnlyLicenseAsync())
+        Logger.Debug("Is Analyzer Available: {0}", calmeZo.Licensing.Client.Services.LicensingService.Client.IsAnalyzerAvailableAsync())
 
         'When a failure is reported here, most of the time the dev master/analyzer licenses are available, however designer license is only expired/missing
         Logger.Debug("Available Modules: {0} ", AegisLicenseManager.ClientServerLicenseManager.ModulesToMaintain)
@@ -144,14 +149,14 @@ Public Class AegisLicensingConnectionDiagnosisForm : Inherits ChildFormSuperClas
 
         Dim avail_licenseModules As New LicensingEnums.AegisLicenseModules
 
-        designer_status = Await calmeZo.Licensing.Client.Services.LicensingService.Client.IsDesignerAvailable()
+        designer_status = Await calmeZo.Licensing.Client.Services.LicensingService.Client.HasAnalyzerOrDesignerOnlyLicenseAsync()
 
         If designer_status Then
 
             avail_licenseModules = avail_licenseModules Or LicensingEnums.AegisLicenseModules.Designer
         End If
 
-        analyzer_status = Await calmeZo.Licensing.Client.Services.LicensingService.Client.IsAnalyzerAvailable()
+        analyzer_status = Await calmeZo.Licensing.Client.Services.LicensingService.Client.IsAnalyzerAvailableAsync()
 
         If analyzer_status Then
 
@@ -205,7 +210,7 @@ Public Class AegisLicensingConnectionDiagnosisForm : Inherits ChildFormSuperClas
 
         ' DiagnosticFailed sets Success. Without a designer licence, the result is reset, the user
         ' is warned, and the diagnosis runs again while the form stays open.
-        If Me.FormResult = LicensingEnums.Result.Success AndAlso Not Await calmeZo.Licensing.Client.Services.LicensingService.Client.IsDesignerAvailable() Then
+        If Me.FormResult = LicensingEnums.Result.Success AndAlso Not Await calmeZo.Licensing.Client.Services.LicensingService.Client.HasAnalyzerOrDesignerOnlyLicenseAsync() Then
 
             Logger.Information("Licenses were checked out but the designer license is missing or expired.")
 
@@ -221,7 +226,7 @@ Public Class AegisLicensingConnectionDiagnosisForm : Inherits ChildFormSuperClas
 
         End If
 
-        Dim designer_status As Boolean = Await calmeZo.Licensing.Client.Services.LicensingService.Client.IsDesignerAvailable()
+        Dim designer_status As Boolean = Await calmeZo.Licensing.Client.Services.LicensingService.Client.HasAnalyzerOrDesignerOnlyLicenseAsync()
 
         If designer_status OrElse Me.closeForm Then
 
@@ -247,7 +252,7 @@ Public Class AegisLicensingConnectionDiagnosisForm : Inherits ChildFormSuperClas
 
             End If
 
-            Dim licenses_valid As Boolean = Await calmeZo.Licensing.Client.Services.LicensingService.Client.IsDesignerAvailable() AndAlso Me.FormResult <> LicensingEnums.Result.OpenConnectionForm
+            Dim licenses_valid As Boolean = Await calmeZo.Licensing.Client.Services.LicensingService.Client.HasAnalyzerOrDesignerOnlyLicenseAsync() AndAlso Me.FormResult <> LicensingEnums.Result.OpenConnectionForm
 
             If licenses_valid AndAlso Not Me.closeForm Then
 

@@ -10,19 +10,30 @@ Public Class AegisLicensingSettingsForm
     Dim advancedSettings As Licensing.AegisLicensingAdvancedSettings
     Dim originalSettings As Licensing.AegisLicensingAdvancedSettings
 
+    ''' <summary>
+    ''' The form edits the settings it is given; a copy taken here puts them back unless the form
+    ''' closes with OK.
+    ''' </summary>
+    Public Sub New(settings As Licensing.AegisLicensingAdvancedSettings)
+        InitializeComponent()
+        advancedSettings = settings
+        originalSettings = CType(settings.Clone(), Licensing.AegisLicensingAdvancedSettings)
+        LoadSettings()
+    End Sub
+
     Private Async Sub LoadSettings()
         ' OnExit shows as Yes, and every other check-in option shows as No.
         cbo_check_in.Initialize(GetType(OptionEnumerations.YesNoOptions), If(advancedSettings.CheckInOptions = Licensing.LicensingEnums.CheckInOptions.OnExit, OptionEnumerations.YesNoOptions.Yes, OptionEnumerations.YesNoOptions.No), 0)
         cbo_begin_warning.Initialize(GetType(Licensing.LicensingEnums.WarningStart), advancedSettings.WarningStart, 0)
         cbo_warning_frequency.Initialize(GetType(Licensing.LicensingEnums.WarningFrequency), advancedSettings.WarningFrequency, 0)
-        Dim status As RegistrationStatus = Await LicensingService.Client.CheckRegistrationStatusAsync()
+        Dim status As RegistrationStatus = Await LicensingService.Client.CheckRegistrationAsync()
         ' The checkout list is filled only for a registered client. Otherwise it stays empty.
         If status = RegistrationStatus.Registered Then
             PopulateCheckoutCombobox()
         End If
         ' The handler is attached only after the await, so changes made during the status check do
         ' not rebuild the list.
-        AddHandler Settings.Instance.PropertyChanged, AddressOf Settings_PropertyChanged
+        AddHandler calmeZo.Licensing.Common.Base.Settings.Instance.PropertyChanged, AddressOf Settings_PropertyChanged
     End Sub
 
     Private Sub PopulateCheckoutCombobox()
@@ -31,10 +42,10 @@ Public Class AegisLicensingSettingsForm
             Dim item As New DevComponents.DotNetBar.ComboBoxItem With {.Text = calmeZo.Utilities.Extensions.EnumExtensions.GetDescription(length), .Tag = length}
             ' Lengths are compared as integers against MaximumLicenseCheckoutTime, and longer ones
             ' are left out of the list.
-            If CInt(length) <= Settings.Instance.MaximumLicenseCheckoutTime Then
+            If CInt(length) <= calmeZo.Licensing.Common.Base.Settings.Instance.MaximumLicenseCheckoutTime Then
                 cbo_checkout_length.Items.Add(item)
             End If
-            If CInt(length) = Settings.Instance.LicenseCheckoutTime Then
+            If CInt(length) = calmeZo.Licensing.Common.Base.Settings.Instance.LicenseCheckoutTime Then
                 cbo_checkout_length.SelectedItem = item
             End If
         Next
@@ -47,9 +58,9 @@ Public Class AegisLicensingSettingsForm
 
     Private Sub cbo_checkout_length_DropDown(sender As Object, e As EventArgs) Handles cbo_checkout_length.SelectedIndexChanged
         If cbo_checkout_length.SelectedItem Is Nothing Then Return
-        ' This is written straight to Settings.Instance rather than advancedSettings, so the
+        ' This is written straight to calmeZo.Licensing.Common.Base.Settings.Instance rather than advancedSettings, so the
         ' restore from originalSettings does not cover it.
-        Settings.Instance.LicenseCheckoutTime = CType(CType(cbo_checkout_length.SelectedItem, DevComponents.DotNetBar.ComboBoxItem).Tag, Licensing.LicensingEnums.CheckoutLength)
+        calmeZo.Licensing.Common.Base.Settings.Instance.LicenseCheckoutTime = CType(CType(cbo_checkout_length.SelectedItem, DevComponents.DotNetBar.ComboBoxItem).Tag, Licensing.LicensingEnums.CheckoutLength)
     End Sub
 
     Private Sub btn_ok_Click(sender As Object, e As EventArgs) Handles btn_ok.Click
@@ -71,8 +82,8 @@ Public Class AegisLicensingSettingsForm
 
     Private Sub cbo_check_in_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbo_check_in.SelectedIndexChanged
         Dim selection = CType(cbo_check_in.SelectedEnumValue, OptionEnumerations.YesNoOptions)
-        ' No maps back to AfterCheckOut.
-        advancedSettings.CheckInOptions = If(selection = OptionEnumerations.YesNoOptions.Yes, Licensing.LicensingEnums.CheckInOptions.OnExit, Licensing.LicensingEnums.CheckInOptions.AfterCheckOut)
+        ' No maps back to Expiry.
+        advancedSettings.CheckInOptions = If(selection = OptionEnumerations.YesNoOptions.Yes, Licensing.LicensingEnums.CheckInOptions.OnExit, Licensing.LicensingEnums.CheckInOptions.Expiry)
     End Sub
 
     Private Sub Settings_PropertyChanged(sender As Object, e As PropertyChangedEventArgs)
@@ -85,7 +96,7 @@ Public Class AegisLicensingSettingsForm
     Protected Overrides Sub OnClosed(e As EventArgs)
         MyBase.OnClosed(e)
         ' Detaching here stops the shared Settings instance from calling into a closed form.
-        RemoveHandler Settings.Instance.PropertyChanged, AddressOf Settings_PropertyChanged
+        RemoveHandler calmeZo.Licensing.Common.Base.Settings.Instance.PropertyChanged, AddressOf Settings_PropertyChanged
         If Me.DialogResult <> Windows.Forms.DialogResult.OK Then advancedSettings.Load(originalSettings)
     End Sub
 

@@ -48,6 +48,17 @@ Partial Public Class AegisLicensingWizard
         End Get
     End Property
 
+    ''' <summary>
+    ''' showLicenseWizard keeps the user on the server page; without checkOutLicense, closing the
+    ''' wizard checks no licence.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, checkOutLicense As Boolean, showLicenseWizard As Boolean)
+        InitializeComponent()
+        _global = globalSettings
+        _forceServerSelection = showLicenseWizard
+        _skipLicenseCheckOnClose = Not checkOutLicense
+    End Sub
+
     Public ReadOnly Property CheckoutSuccessfull As Boolean
         Get
             Return _checkoutSuccessfulFlag
@@ -60,7 +71,7 @@ Partial Public Class AegisLicensingWizard
         End Get
     End Property
 
-    Private Sub _connecting_lbl_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub _connecting_lbl_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbl_connecting_error_text.GotFocus
         Log.Debug("")
         lbl_connecting_error_text.Visible = False
         page_connect.NextButtonEnabled = eWizardButtonState.False
@@ -70,7 +81,7 @@ Partial Public Class AegisLicensingWizard
     ''' Updates are marshalled to the UI thread. Both error labels always show the same text, and a
     ''' blank or whitespace message hides both.
     ''' </summary>
-    Private Sub _handle_console_messages(ByVal sender As System.Object, ByVal e As SimpleMessageEventArgs)
+    Private Sub _handle_console_messages(ByVal sender As System.Object, ByVal e As SimpleMessageEventArgs) Handles ConnectionDiagnosticsStep1.DisplayErrorTextRequest, CheckoutResultsStep1.DisplayErrorTextRequest
         Invoke(Sub()
                    lbl_connecting_error_text.Visible = False
                    lbl_results_error_text.Visible = False
@@ -88,13 +99,13 @@ Partial Public Class AegisLicensingWizard
     ''' ConnectionDiagnosticsStep1.Connect. Next stays disabled until _server_step_onEnter enables
     ''' it.
     ''' </summary>
-    Private Sub _handle_server_scanning_console_messages(ByVal sender As System.Object, ByVal e As calmeZo.Licensing.Api.Models.HealthCheck)
+    Private Sub _handle_server_scanning_console_messages(ByVal sender As System.Object, ByVal e As calmeZo.Licensing.Api.Models.HealthCheck) Handles ScanNetworkControlStep1.HostFound
         Log.Debug("")
         _connectionDiagnosticsResult = e
         page_select_server.NextButtonEnabled = eWizardButtonState.False
     End Sub
 
-    Private Sub _server_step_onEnter(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub _server_step_onEnter(ByVal sender As Object, ByVal e As EventArgs) Handles page_select_server.AfterPageDisplayed
         Log.Debug("Enter on SERVER_STEP")
         page_select_server.NextButtonEnabled = eWizardButtonState.True
     End Sub
@@ -103,7 +114,7 @@ Partial Public Class AegisLicensingWizard
     ''' The flag is set whether or not a message came with the callback. Non-empty text is shown as
     ''' an error on the results page, and _manage_close relies on the flag.
     ''' </summary>
-    Private Sub Form_RunCheckoutSuccessfullCallback(sender As Object, e As SimpleMessageEventArgs)
+    Private Sub Form_RunCheckoutSuccessfullCallback(sender As Object, e As SimpleMessageEventArgs) Handles CheckoutResultsStep1.LicensesCheckedOut
         Invoke(Sub()
                    Dim message As SimpleMessageEventArgs = e
                    Log.Debug("")
@@ -128,7 +139,7 @@ Partial Public Class AegisLicensingWizard
     ''' <summary>
     ''' Entering the checkout page starts the checkout immediately.
     ''' </summary>
-    Private Sub _checkoutstep_onenter(sender As Object, e As EventArgs)
+    Private Sub _checkoutstep_onenter(sender As Object, e As EventArgs) Handles page_checkout.AfterPageDisplayed
         Log.Debug("Enter on CHECKOUT_STEP")
         CheckoutStep1.CheckoutLicenses()
     End Sub
@@ -156,7 +167,7 @@ Partial Public Class AegisLicensingWizard
         Me.Close()
     End Sub
 
-    Private Sub _readOnlyOptionSelector_readOnlyModeRequested(ByVal sender As Object, e As ReadOnlyModeRequestEventArgs)
+    Private Sub _readOnlyOptionSelector_readOnlyModeRequested(ByVal sender As Object, e As ReadOnlyModeRequestEventArgs) Handles ReadOnlyOptionSelector1.OnReadOnlyModeRequested
         Log.Debug("ReadOnlyOption By default: {@ReadOnlyOptionByDefault}", e.ReadOnlyModeByDefault)
         If e.ReadOnlyModeByDefault Then
             ' This only ever switches ReadOnlyModeOnStartup on. An unticked default leaves the
@@ -184,7 +195,7 @@ Partial Public Class AegisLicensingWizard
         ElseIf Wizard1.SelectedPage Is page_checkout Then
             ' Returning to checkout resets the module choice to Analyzer when the default modules
             ' include it, and to Designer otherwise.
-            CheckoutStep1.cbo_checkout.SelectedEnumValue = If(_global.LicenseSettings.DefaultModules.HasFlag(AegisLicenseModules.Analyzer), CheckoutStep.Modules.Analyzer, CheckoutStep.Modules.Designer)
+            CheckoutStep1.cbo_checkout.SelectedEnumValue = If(_global.LicenseSettings.DefaultModules.HasFlag(AegisLicenseModules.Analyzer), CheckoutStep.Modules.DesignerAndAnalyzer, CheckoutStep.Modules.Designer)
         End If
     End Sub
 
@@ -193,7 +204,7 @@ Partial Public Class AegisLicensingWizard
     ''' Await. Closing is therefore cancelled up front. The form is closed later by calling Close()
     ''' again after _readOnlyOptionPressed is set, which lets that second pass through.
     ''' </summary>
-    Private Async Sub _manage_close(sender As Object, e As FormClosingEventArgs)
+    Private Async Sub _manage_close(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Log.Debug("")
         If Not _readOnlyOptionPressed Then
             e.Cancel = True
@@ -202,7 +213,7 @@ Partial Public Class AegisLicensingWizard
             Dim m As AegisLicenseModules = Await AegisLicenseManager.ClientServerLicenseManager.GetMissingOrExpiredModules()
             ' A checkout that reported success but left Designer unavailable keeps the wizard
             ' open. The flag and result are reset and the current step is run again.
-            If _checkoutSuccessfulFlag AndAlso Not Await calmeZo.Licensing.Client.Services.LicensingService.Client.IsDesignerAvailable() Then
+            If _checkoutSuccessfulFlag AndAlso Not Await calmeZo.Licensing.Client.Services.LicensingService.Client.HasAnalyzerOrDesignerOnlyLicenseAsync() Then
                 Log.Information("")
                 AegisDialogFactory.LicensesExpiredInLicensingFormDialog(Me)
                 _formResult = LicensingEnums.Result.None
@@ -216,7 +227,7 @@ Partial Public Class AegisLicensingWizard
                     CheckoutResultsStep1.ConnectionFailedSetup()
                     CheckoutStep1.CheckoutLicenses()
                 End If
-            ElseIf Await calmeZo.Licensing.Client.Services.LicensingService.Client.IsDesignerAvailable() Then
+            ElseIf Await calmeZo.Licensing.Client.Services.LicensingService.Client.HasAnalyzerOrDesignerOnlyLicenseAsync() Then
                 If m.HasFlag(AegisLicenseModules.Analyzer) Then
                     If MessageBox.Show(Me, UI_Strings.str_YourAnalyzerLicenseHasExpiredWouldYouLikeToProceedWithoutIt, UI_Strings.str_Warning, MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = DialogResult.Yes Then
                         Log.Information("Form result is: {@FormResult}", _formResult)
@@ -287,7 +298,7 @@ Partial Public Class AegisLicensingWizard
             CheckoutStep1.CheckoutLicenses()
         Else
             Log.Debug("")
-            Await calmeZo.Licensing.Client.Services.LicensingService.Client.RefreshLicensesAsync()
+            Await calmeZo.Licensing.Client.Services.LicensingService.Client.ProcessCertificatesAsync()
         End If
         Log.Debug("")
     End Function
@@ -297,7 +308,7 @@ Partial Public Class AegisLicensingWizard
     ''' master certificate is installed, and both server certificates are found in the local store
     ''' by thumbprint. Otherwise the server page stays.
     ''' </summary>
-    Private Async Sub _check_server_configuration(ByVal sender As Object, ByVal e As EventArgs)
+    Private Async Sub _check_server_configuration(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Log.Debug("")
         Await ScanNetworkControlStep1.Configure(_global)
         ' Forced selection keeps the user on the server page after Configure.
@@ -305,7 +316,7 @@ Partial Public Class AegisLicensingWizard
             Return
         End If
         Dim serverStatus As WebServerStatus = Await calmeZo.Licensing.Client.Services.LicensingService.Client.CheckWebServerStatusAsync()
-        Dim configuration As HealthCheck = Await calmeZo.Licensing.Client.Services.LicensingService.Client.GetWebServerConfigurationAsync()
+        Dim configuration As HealthCheck = Await calmeZo.Licensing.Client.Services.LicensingService.Client.GetHealthCheckAsync()
         Log.Debug("", serverStatus)
         ' Without a configuration no certificate check runs and the wizard stays where it is.
         If configuration Is Nothing Then
@@ -316,9 +327,9 @@ Partial Public Class AegisLicensingWizard
         Dim installedSigningCertificate As X509Certificate2 = X509CertificateService.GetCertificateFromStoreByThumbprint(signingCertificate.Thumbprint)
         Dim activationCertificate As X509Certificate2 = X509CertificateService.CertificateFromString(configuration.ActivationCertificate)
         Dim installedActivationCertificate As X509Certificate2 = X509CertificateService.GetCertificateFromStoreByThumbprint(activationCertificate.Thumbprint)
-        Dim registration As RegistrationStatus = Await calmeZo.Licensing.Client.Services.LicensingService.Client.CheckRegistrationStatusAsync()
+        Dim registration As RegistrationStatus = Await calmeZo.Licensing.Client.Services.LicensingService.Client.CheckRegistrationAsync()
         Log.Debug("", registration)
-        If serverStatus = WebServerStatus.Running AndAlso registration = RegistrationStatus.Registered AndAlso X509CertificateService.IsMasterCertificateInstalled() AndAlso installedSigningCertificate IsNot Nothing AndAlso installedActivationCertificate IsNot Nothing Then
+        If serverStatus = WebServerStatus.Online AndAlso registration = RegistrationStatus.Registered AndAlso X509CertificateService.IsMasterCertificateInstalled() AndAlso installedSigningCertificate IsNot Nothing AndAlso installedActivationCertificate IsNot Nothing Then
             Log.Debug("")
             Wizard1.SelectedPage = page_checkout
         Else
@@ -388,7 +399,7 @@ Partial Public Class AegisLicensingWizard
                 }
                 ' The Connect button's action returns ButtonPressed.Cancel, so this branch is the
                 ' one that goes on to the new server.
-                If CustomMessageBox.Show(Me, UI_Strings.str_Warning, UI_Strings.str_ConnectingToANewHostWillInvalidateAnyLicensesYouHaveCheckedOutWithTheCurrentServerYouWillNeedToObtainANewValidLicenseFromTheNewServerWouldYouLikeToProceed, MessageType.Yes, buttons, CustomMessageBox.CloseFunction(), Nothing, buttons(0), True, FormStartPosition.CenterParent).Result = ButtonPressed.Cancel Then
+                If CustomMessageBox.Show(Me, UI_Strings.str_Warning, UI_Strings.str_ConnectingToANewHostWillInvalidateAnyLicensesYouHaveCheckedOutWithTheCurrentServerYouWillNeedToObtainANewValidLicenseFromTheNewServerWouldYouLikeToProceed, MessageType.Question, buttons, CustomMessageBox.CloseFunction(), Nothing, buttons(0), True, FormStartPosition.CenterParent).Result = ButtonPressed.Cancel Then
                     page_connect.NextButtonEnabled = eWizardButtonState.True
                     Wizard1.SelectedPage = page_connect
                     ' The client is unregistered before diagnostics run against the new host, as
@@ -408,7 +419,7 @@ Partial Public Class AegisLicensingWizard
         End If
     End Sub
 
-    Private Async Sub _results_step_requested(sender As Object, args As EventArgs)
+    Private Async Sub _results_step_requested(sender As Object, args As EventArgs) Handles CheckoutStep1.LicenseCheckoutRequested
         Await _midformResults()
     End Sub
 

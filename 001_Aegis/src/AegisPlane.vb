@@ -33,7 +33,7 @@ Partial Public Class AegisPlane
         _comments = comments
 
         _meta_data = meta_data
-        _tags = tags
+        _tags = If(tags, New List(Of String))
 
     End Sub
 
@@ -43,7 +43,14 @@ Partial Public Class AegisPlane
     ''' source's values even if that load raises Color or other notifications handled by
     ''' OnPlanePropertyChanged.
     ''' </summary>
-    Protected Sub Load(ByVal aegis_plane As AegisPlane)
+    ''' <summary>A copy of the plane: its geometry and style, id, group, tags, comments and metadata.</summary>
+    Public Sub New(ByVal aegis_plane As AegisPlane)
+        MyBase.New()
+        MyBase.Load(aegis_plane)
+        Load(aegis_plane)
+    End Sub
+
+    Protected Overloads Sub Load(ByVal aegis_plane As AegisPlane)
 
         _id = aegis_plane.ID
 
@@ -277,7 +284,7 @@ Partial Public Class AegisPlane
         ' update fields as they are.
         Select Case e.PropertyName
 
-            Case NameOf(Color), NameOf(Comments), NameOf([ID]), NameOf(AllowEdit), NameOf(DescriptiveTags)
+            Case NameOf(Color), NameOf(Comments), NameOf([ID]), "AllowEdit", NameOf(DescriptiveTags)
                 UpdateModified()
 
             Case Else

@@ -7,6 +7,20 @@ Public Class AegisToastNotification
     Dim _message As String
     Dim _icon As Image
 
+    ''' <summary>
+    ''' Shows a toast with the message and icon on the parent; while it is displayed it is shown again every
+    ''' interval milliseconds. It closes with its parent.
+    ''' </summary>
+    Public Sub New(message As String, parent As Control, text_color As Color, icon As Image, interval As Integer)
+        _timer = New Timer With {.Interval = interval}
+        AddHandler _timer.Tick, Sub(sender, e) _Timer_Tick()
+        AddHandler parent.Disposed, Sub(sender, e) _parent_disposed()
+        AddHandler parent.ParentChanged, Sub(sender, e)
+                                             If parent.Parent Is Nothing Then _parent_removed()
+                                         End Sub
+        ShowNew(message, parent, text_color, icon)
+    End Sub
+
     Public Sub Show()
 
         ' A toast already on screen is left as it is, so calling Show again neither stacks a

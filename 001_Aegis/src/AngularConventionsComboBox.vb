@@ -137,6 +137,10 @@ Partial Public Class AngularConventionListItem
 
 #End Region
 
+    Public Sub New(convention As AngularConverter)
+        _Convention = convention
+    End Sub
+
 #Region "Field-backed Properties"
 
     Public ReadOnly Property Convention As AngularConverter

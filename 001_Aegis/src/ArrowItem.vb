@@ -199,7 +199,7 @@ Public Class ArrowItem
     ''' <summary>
     ''' LockedLocation
     ''' </summary>
-    Public Property LockedLocation As Boolean
+    Public Property LockedLocation As Boolean Implements IReportItem.LockedLocation
         Set(value As Boolean)
             ' An unchanged value returns early and raises no event.
             If _locked = value Then Exit Property
@@ -465,7 +465,7 @@ Public Class ArrowItem
 
 #Region "Reading"
 
-    Private Sub ReadFromStream(inputStream As Stream)
+    Private Sub ReadFromStream(inputStream As Stream) Implements IReportItem.ReadFromStream
 
         ' The reader is not disposed, which leaves inputStream open for the caller.
         Dim binaryReader As New BinaryReader(inputStream)
@@ -496,7 +496,7 @@ Public Class ArrowItem
 #End Region
 
 #Region "Writing"
-    Public Overridable Sub writeToStream(outputStream As System.IO.Stream, saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
+    Public Overridable Sub writeToStream(outputStream As System.IO.Stream, saveAsReleaseVersion As calmeZo.Aegis.Base.Version) Implements IReportItem.writeToStream
 
         Dim binaryWriter As New BinaryWriter(outputStream)
 

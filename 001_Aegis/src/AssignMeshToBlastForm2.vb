@@ -237,7 +237,7 @@ Partial Public Class AssignMeshToBlastForm2
         If Me._blast.IsEmpty() Then Return
         Me._loaded = True
 
-        Me._blast.BreakMesh.brightness = UU_CAD.Intensity.even
+        Me._blast.BreakMesh.brightness = UU_CAD.Intensity.Normal
         Me._mesh.Visible = False
         Me.RestartComputation()
     End Sub

@@ -160,7 +160,7 @@ Partial Class AttenuationControl
         resources.ApplyResources(Me.DoubleUnitInput31, "DoubleUnitInput31")
         Me.DoubleUnitInput31.MinBaseValue = 0R
         Me.DoubleUnitInput31.Name = "DoubleUnitInput31"
-        Me.DoubleUnitInput31.NumberOfSignificantDigits = 3
+        Me.DoubleUnitInput31.DisplayedDigits = 3
         Me.DoubleUnitInput31.PushButtonEnabled = True
         Me.DoubleUnitInput31.PushButtonImage = Nothing
         Me.DoubleUnitInput31.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.NAN
@@ -411,7 +411,7 @@ Partial Class AttenuationControl
         resources.ApplyResources(Me.dui_b_value_slope, "dui_b_value_slope")
         Me.dui_b_value_slope.MinBaseValue = 0R
         Me.dui_b_value_slope.Name = "dui_b_value_slope"
-        Me.dui_b_value_slope.NumberOfSignificantDigits = 3
+        Me.dui_b_value_slope.DisplayedDigits = 3
         Me.dui_b_value_slope.PushButtonEnabled = True
         Me.dui_b_value_slope.PushButtonImage = Nothing
         Me.dui_b_value_slope.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.NAN
@@ -462,7 +462,7 @@ Partial Class AttenuationControl
         resources.ApplyResources(Me.dui_k_value_pressure, "dui_k_value_pressure")
         Me.dui_k_value_pressure.MinBaseValue = 0R
         Me.dui_k_value_pressure.Name = "dui_k_value_pressure"
-        Me.dui_k_value_pressure.NumberOfSignificantDigits = 3
+        Me.dui_k_value_pressure.DisplayedDigits = 3
         Me.dui_k_value_pressure.PushButtonEnabled = True
         Me.dui_k_value_pressure.PushButtonImage = CType(resources.GetObject("dui_k_value_pressure.PushButtonImage"), System.Drawing.Image)
         Me.dui_k_value_pressure.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.NAN
@@ -506,7 +506,7 @@ Partial Class AttenuationControl
         resources.ApplyResources(Me.dui_k_value_intercept, "dui_k_value_intercept")
         Me.dui_k_value_intercept.MinBaseValue = 0R
         Me.dui_k_value_intercept.Name = "dui_k_value_intercept"
-        Me.dui_k_value_intercept.NumberOfSignificantDigits = 3
+        Me.dui_k_value_intercept.DisplayedDigits = 3
         Me.dui_k_value_intercept.PushButtonEnabled = True
         Me.dui_k_value_intercept.PushButtonImage = CType(resources.GetObject("dui_k_value_intercept.PushButtonImage"), System.Drawing.Image)
         Me.dui_k_value_intercept.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.NAN
@@ -575,7 +575,7 @@ Partial Class AttenuationControl
         resources.ApplyResources(Me.dui_overlay_b_value, "dui_overlay_b_value")
         Me.dui_overlay_b_value.MinBaseValue = 0R
         Me.dui_overlay_b_value.Name = "dui_overlay_b_value"
-        Me.dui_overlay_b_value.NumberOfSignificantDigits = 3
+        Me.dui_overlay_b_value.DisplayedDigits = 3
         Me.dui_overlay_b_value.PushButtonEnabled = True
         Me.dui_overlay_b_value.PushButtonImage = Nothing
         Me.dui_overlay_b_value.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.NAN
@@ -626,7 +626,7 @@ Partial Class AttenuationControl
         resources.ApplyResources(Me.dui_overlay_k_value_pressure, "dui_overlay_k_value_pressure")
         Me.dui_overlay_k_value_pressure.MinBaseValue = 0R
         Me.dui_overlay_k_value_pressure.Name = "dui_overlay_k_value_pressure"
-        Me.dui_overlay_k_value_pressure.NumberOfSignificantDigits = 3
+        Me.dui_overlay_k_value_pressure.DisplayedDigits = 3
         Me.dui_overlay_k_value_pressure.PushButtonEnabled = True
         Me.dui_overlay_k_value_pressure.PushButtonImage = CType(resources.GetObject("dui_overlay_k_value_pressure.PushButtonImage"), System.Drawing.Image)
         Me.dui_overlay_k_value_pressure.TabStop = False
@@ -671,7 +671,7 @@ Partial Class AttenuationControl
         resources.ApplyResources(Me.dui_overlay_k_value, "dui_overlay_k_value")
         Me.dui_overlay_k_value.MinBaseValue = 0R
         Me.dui_overlay_k_value.Name = "dui_overlay_k_value"
-        Me.dui_overlay_k_value.NumberOfSignificantDigits = 3
+        Me.dui_overlay_k_value.DisplayedDigits = 3
         Me.dui_overlay_k_value.PushButtonChecked = True
         Me.dui_overlay_k_value.PushButtonEnabled = True
         Me.dui_overlay_k_value.PushButtonImage = CType(resources.GetObject("dui_overlay_k_value.PushButtonImage"), System.Drawing.Image)
@@ -900,7 +900,7 @@ Partial Class AttenuationControl
         Me.dui_explosive_density.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_explosive_density, "dui_explosive_density")
         Me.dui_explosive_density.Name = "dui_explosive_density"
-        Me.dui_explosive_density.NumberOfSignificantDigits = 3
+        Me.dui_explosive_density.DisplayedDigits = 3
         Me.dui_explosive_density.PushButtonEnabled = True
         Me.dui_explosive_density.PushButtonImage = Nothing
         Me.dui_explosive_density.TabStop = False
@@ -1036,7 +1036,7 @@ Partial Class AttenuationControl
         Me.dui_dynamic_compressive_strength.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_dynamic_compressive_strength, "dui_dynamic_compressive_strength")
         Me.dui_dynamic_compressive_strength.Name = "dui_dynamic_compressive_strength"
-        Me.dui_dynamic_compressive_strength.NumberOfSignificantDigits = 0
+        Me.dui_dynamic_compressive_strength.DisplayedDigits = 0
         Me.dui_dynamic_compressive_strength.PushButtonEnabled = True
         Me.dui_dynamic_compressive_strength.PushButtonImage = Nothing
         Me.dui_dynamic_compressive_strength.TabStop = False
@@ -1057,7 +1057,7 @@ Partial Class AttenuationControl
         Me.dui_swave.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_swave, "dui_swave")
         Me.dui_swave.Name = "dui_swave"
-        Me.dui_swave.NumberOfSignificantDigits = 0
+        Me.dui_swave.DisplayedDigits = 0
         Me.dui_swave.PushButtonEnabled = True
         Me.dui_swave.PushButtonImage = Nothing
         Me.dui_swave.TabStop = False
@@ -1078,7 +1078,7 @@ Partial Class AttenuationControl
         Me.dui_crack_velocity.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_crack_velocity, "dui_crack_velocity")
         Me.dui_crack_velocity.Name = "dui_crack_velocity"
-        Me.dui_crack_velocity.NumberOfSignificantDigits = 3
+        Me.dui_crack_velocity.DisplayedDigits = 3
         Me.dui_crack_velocity.PushButtonEnabled = True
         Me.dui_crack_velocity.PushButtonImage = Nothing
         Me.dui_crack_velocity.TabStop = False
@@ -1099,7 +1099,7 @@ Partial Class AttenuationControl
         Me.dui_dynamic_tensile_strength.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_dynamic_tensile_strength, "dui_dynamic_tensile_strength")
         Me.dui_dynamic_tensile_strength.Name = "dui_dynamic_tensile_strength"
-        Me.dui_dynamic_tensile_strength.NumberOfSignificantDigits = 0
+        Me.dui_dynamic_tensile_strength.DisplayedDigits = 0
         Me.dui_dynamic_tensile_strength.PushButtonEnabled = True
         Me.dui_dynamic_tensile_strength.PushButtonImage = Nothing
         Me.dui_dynamic_tensile_strength.TabStop = False
@@ -1114,7 +1114,7 @@ Partial Class AttenuationControl
         Me.dui_static_compressive_strength.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_static_compressive_strength, "dui_static_compressive_strength")
         Me.dui_static_compressive_strength.Name = "dui_static_compressive_strength"
-        Me.dui_static_compressive_strength.NumberOfSignificantDigits = 0
+        Me.dui_static_compressive_strength.DisplayedDigits = 0
         Me.dui_static_compressive_strength.PushButtonEnabled = True
         Me.dui_static_compressive_strength.PushButtonImage = CType(resources.GetObject("dui_static_compressive_strength.PushButtonImage"), System.Drawing.Image)
         Me.dui_static_compressive_strength.ShowRequiredInputHighlight = True
@@ -1131,7 +1131,7 @@ Partial Class AttenuationControl
         Me.dui_static_tensile_strength.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_static_tensile_strength, "dui_static_tensile_strength")
         Me.dui_static_tensile_strength.Name = "dui_static_tensile_strength"
-        Me.dui_static_tensile_strength.NumberOfSignificantDigits = 0
+        Me.dui_static_tensile_strength.DisplayedDigits = 0
         Me.dui_static_tensile_strength.PushButtonEnabled = True
         Me.dui_static_tensile_strength.PushButtonImage = CType(resources.GetObject("dui_static_tensile_strength.PushButtonImage"), System.Drawing.Image)
         Me.dui_static_tensile_strength.ShowRequiredInputHighlight = True
@@ -1180,7 +1180,7 @@ Partial Class AttenuationControl
         Me.dui_pwave.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_pwave, "dui_pwave")
         Me.dui_pwave.Name = "dui_pwave"
-        Me.dui_pwave.NumberOfSignificantDigits = 0
+        Me.dui_pwave.DisplayedDigits = 0
         Me.dui_pwave.PushButtonEnabled = True
         Me.dui_pwave.PushButtonImage = Nothing
         Me.dui_pwave.TabStop = False
@@ -1195,7 +1195,7 @@ Partial Class AttenuationControl
         Me.dui_rock_density.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_rock_density, "dui_rock_density")
         Me.dui_rock_density.Name = "dui_rock_density"
-        Me.dui_rock_density.NumberOfSignificantDigits = 3
+        Me.dui_rock_density.DisplayedDigits = 3
         Me.dui_rock_density.PushButtonEnabled = True
         Me.dui_rock_density.PushButtonImage = Nothing
         Me.dui_rock_density.TabStop = False

@@ -38,6 +38,19 @@ Partial Public Class AvailableSurpacStringRecordOptions
     Public Sub New()
     End Sub
 
+    Public Sub New(holeCollars As SurpacStringRecordOption, holeToes As SurpacStringRecordOption, laserLines As SurpacStringRecordOption,
+                   holes As SurpacStringRecordOption, holePivots As SurpacStringRecordOption, referenceLine As SurpacStringRecordOption,
+                   ringMarkers As SurpacStringRecordOption, collarCentroid As SurpacStringRecordOption)
+        Me.HoleCollars = holeCollars
+        Me.HoleToes = holeToes
+        Me.LaserLines = laserLines
+        Me.Holes = holes
+        Me.HolePivots = holePivots
+        Me.ReferenceLine = referenceLine
+        Me.RingMarkers = ringMarkers
+        Me.CollarCentroid = collarCentroid
+    End Sub
+
     Public Property HoleCollars As SurpacStringRecordOption
 
     Public Property HoleToes As SurpacStringRecordOption
@@ -168,7 +181,7 @@ Partial Public Class AvailableSurpacStringRecordOptions
 
         tmp = New SurpacStringRecordOption("HOLE_COLLARS", 1, New List(Of String)({"8"}))
         tmp2 = New SurpacStringRecordOption("HOLE_TOES", 1, New List(Of String)({"9"}))
-        tmp3 = New SurpacStringRecordOption("1. IREDES Collars")
+        tmp3 = New SurpacStringRecordOption("1. IREDES Collars", 0, New List(Of String))
 
         tmp3.StringNumber = 1
         tmp3.DValues.Add("Hole ID")
@@ -177,13 +190,13 @@ Partial Public Class AvailableSurpacStringRecordOptions
         tmp3.DValues.Add("Fan")
         tmp3.DValues.Add("1. IREDES Collars")
 
-        tmp4 = New SurpacStringRecordOption("2. IREDES Toes")
+        tmp4 = New SurpacStringRecordOption("2. IREDES Toes", 0, New List(Of String))
         tmp4.StringNumber = 32000
         tmp4.DValues.Add("Project")
         tmp4.DValues.Add("2. IREDES Toes")
         tmp4.DValues.Add("Number of Holes in Part")
 
-        tmp5 = New SurpacStringRecordOption("3. IREDES Pivots")
+        tmp5 = New SurpacStringRecordOption("3. IREDES Pivots", 0, New List(Of String))
         tmp5.StringNumber = 32001
         tmp5.DValues.Add("Design Type")
         tmp5.DValues.Add("Elevation")
@@ -192,7 +205,7 @@ Partial Public Class AvailableSurpacStringRecordOptions
         tmp5.DValues.Add("Annotation")
         tmp5.DValues.Add("3. IREDES Pivots")
 
-        tmp6 = New SurpacStringRecordOption("5. Reference Line")
+        tmp6 = New SurpacStringRecordOption("5. Reference Line", 0, New List(Of String))
         tmp6.StringNumber = 16
         tmp6.DValues.Add("Design Type")
         tmp6.DValues.Add("Elevation")
@@ -201,7 +214,7 @@ Partial Public Class AvailableSurpacStringRecordOptions
         tmp6.DValues.Add("Annotation")
         tmp6.DValues.Add("5. Reference Line")
 
-        tmp7 = New SurpacStringRecordOption("6. Ring Markers")
+        tmp7 = New SurpacStringRecordOption("6. Ring Markers", 0, New List(Of String))
         tmp7.StringNumber = 2
         tmp7.DValues.Add("Design Type")
         tmp7.DValues.Add("Elevation")
@@ -211,7 +224,7 @@ Partial Public Class AvailableSurpacStringRecordOptions
         tmp7.DValues.Add("Centroid Angle (Degrees)")
         tmp7.DValues.Add("6. Ring Markers")
 
-        tmp8 = New SurpacStringRecordOption("7. Calculated Results - Centroids")
+        tmp8 = New SurpacStringRecordOption("7. Calculated Results - Centroids", 0, New List(Of String))
         tmp8.StringNumber = 10
         tmp8.DValues.Add("Design Type")
         tmp8.DValues.Add("Project")

@@ -12,6 +12,34 @@ Public Class AxisDisplaySettings
     Implements IBindableObject, IStreamable
 
     ''' <summary>
+    ''' An axis shown with automatic steps (10, every 5th major), light grey dotted minor lines,
+    ''' grey major lines, a black axis line and labels in the default text style, unrounded.
+    ''' </summary>
+    Public Sub New()
+        _StepSize = 10
+        _MajorStep = 5
+        _AutomaticStepSize = True
+        _ShowAxis = True
+        _ShowMinorGridLines = True
+        _ShowMajorGridLines = True
+        _MinorLineStyle = New LineStyle2(Drawing.Color.LightGray, 1.0!, Drawing.Drawing2D.DashStyle.Dot)
+        _MajorLineStyle = New LineStyle2(Drawing.Color.Gray, 1.0!, Drawing.Drawing2D.DashStyle.Solid)
+        _AxisLineStyle = New LineStyle2(Drawing.Color.Black, 1.0!, Drawing.Drawing2D.DashStyle.Solid)
+        _LabelTextStyle = New TextStyle()
+        _LabelPrefix = String.Empty
+        _LabelSuffix = String.Empty
+        _ShowGridLabels = True
+        _LabelRounding = 1
+        _ApplyRounding = False
+    End Sub
+
+    ''' <summary>Settings read from a stream written by <see cref="Write"/>.</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        Read(inputStream)
+    End Sub
+
+    ''' <summary>
     ''' Raised with this instance as sender and one of the PI_ constant names, so listeners can
     ''' switch on those constants.
     ''' </summary>

@@ -4,6 +4,27 @@ Public Class AxisDisplaySettingsSection
     Private _my_settings As GridDisplaySettings
     Private _sis As AxisDisplaySettings
 
+    ''' <summary>
+    ''' The grid's page: its X axis, with the Y axis's page under it.
+    ''' </summary>
+    Public Sub New(global_settings As GlobalSettings, grid_settings As GridDisplaySettings)
+        Me.New(global_settings, grid_settings, grid_settings.XAxisDisplaySettings, My.Resources.UI_Strings.str_Axis)
+        AddSubSection(node_axis, New AxisDisplaySettingsSection(global_settings, grid_settings, grid_settings.YAxisDisplaySettings, My.Resources.UI_Strings.str_Axis1))
+    End Sub
+
+    ''' <summary>The page of one axis of the grid, under the caption given.</summary>
+    Private Sub New(global_settings As GlobalSettings, grid_settings As GridDisplaySettings, axis_settings As AxisDisplaySettings, caption As String)
+        MyBase.New(global_settings, axis_settings)
+        _my_settings = grid_settings
+        _sis = axis_settings
+        node_axis.Text = caption
+        node_axis.Tag = tab_axis
+        InitGUIbindings()
+        InitializeComboboxes()
+        AddHandler CType(_settings, System.ComponentModel.INotifyPropertyChanged).PropertyChanged, AddressOf OnPropertyChanged
+        UpdateAxisTicksize()
+    End Sub
+
     Private Sub InitializeComboboxes()
         Me.cbo_text_alignment.Initialize(GetType(GDIHelper.TextAlignmentOptions), _sis.TextAlignment, 0)
 
@@ -22,39 +43,39 @@ Public Class AxisDisplaySettingsSection
         lcwu_minor_step.DataBindings.Clear()
         If _settings IsNot Nothing Then lcwu_minor_step.DataBindings.Add(New Binding("UnitValue", _settings, "StepSize", True, DataSourceUpdateMode.OnPropertyChanged))
         ' Both step inputs are disabled while AutomaticStepsize is True.
-        If _settings IsNot Nothing Then lcwu_minor_step.DataBindings.Add(New UUBase.Common.Databinding.NegateBinding("Enabled", _settings, "AutomaticStepsize"))
+        If _settings IsNot Nothing Then lcwu_minor_step.DataBindings.Add(New UUBase.Common.Databinding.NegateBinding("Enabled", _settings, "AutomaticStepSize"))
 
         'MajorStepsize with unit
         lcwu_major_step.DataBindings.Clear()
         If _settings IsNot Nothing Then lcwu_major_step.DataBindings.Add(New Binding("UnitValue", _settings, "MajorStep", True, DataSourceUpdateMode.OnPropertyChanged))
-        If _settings IsNot Nothing Then lcwu_major_step.DataBindings.Add(New UUBase.Common.Databinding.NegateBinding("Enabled", _settings, "AutomaticStepsize"))
+        If _settings IsNot Nothing Then lcwu_major_step.DataBindings.Add(New UUBase.Common.Databinding.NegateBinding("Enabled", _settings, "AutomaticStepSize"))
 
         'automatic stepsize
         check_automatic_step_size.DataBindings.Clear()
-        If _settings IsNot Nothing Then check_automatic_step_size.DataBindings.Add(New Binding("Checked", _settings, "AutomaticStepsize", True, DataSourceUpdateMode.OnPropertyChanged))
+        If _settings IsNot Nothing Then check_automatic_step_size.DataBindings.Add(New Binding("Checked", _settings, "AutomaticStepSize", True, DataSourceUpdateMode.OnPropertyChanged))
 
         'major line style
         lspb_major.DataBindings.Clear()
-        If _settings IsNot Nothing Then lspb_major.DataBindings.Add(New Binding("LineStyle", _settings, "MajorGridLineStyle", True, DataSourceUpdateMode.OnPropertyChanged))
+        If _settings IsNot Nothing Then lspb_major.DataBindings.Add(New Binding("LineStyle", _settings, "MajorLineStyle", True, DataSourceUpdateMode.OnPropertyChanged))
         'minor line style
         lspb_minor.DataBindings.Clear()
-        If _settings IsNot Nothing Then lspb_minor.DataBindings.Add(New Binding("LineStyle", _settings, "GridLineStyle", True, DataSourceUpdateMode.OnPropertyChanged))
+        If _settings IsNot Nothing Then lspb_minor.DataBindings.Add(New Binding("LineStyle", _settings, "MinorLineStyle", True, DataSourceUpdateMode.OnPropertyChanged))
 
         'show major grid
         chk_show_major.DataBindings.Clear()
-        If _settings IsNot Nothing Then chk_show_major.DataBindings.Add(New Binding("Checked", _settings, "ShowMajorGrid", True, DataSourceUpdateMode.OnPropertyChanged))
+        If _settings IsNot Nothing Then chk_show_major.DataBindings.Add(New Binding("Checked", _settings, "ShowMajorGridLines", True, DataSourceUpdateMode.OnPropertyChanged))
 
         'show axis
         chk_axis_visible.DataBindings.Clear()
-        If _settings IsNot Nothing Then chk_axis_visible.DataBindings.Add(New Binding("Checked", _settings, "IsVisible", True, DataSourceUpdateMode.OnPropertyChanged))
+        If _settings IsNot Nothing Then chk_axis_visible.DataBindings.Add(New Binding("Checked", _settings, "ShowAxis", True, DataSourceUpdateMode.OnPropertyChanged))
 
         'show minor axis
         chck_show_minor.DataBindings.Clear()
-        If _settings IsNot Nothing Then chck_show_minor.DataBindings.Add(New Binding("Checked", _settings, "ShowMinorTicks", True, DataSourceUpdateMode.OnPropertyChanged))
+        If _settings IsNot Nothing Then chck_show_minor.DataBindings.Add(New Binding("Checked", _settings, "ShowMinorGridLines", True, DataSourceUpdateMode.OnPropertyChanged))
 
         'show labels
         chck_show_labels.DataBindings.Clear()
-        If _settings IsNot Nothing Then chck_show_labels.DataBindings.Add(New Binding("Checked", _settings, "ShowLabels", True, DataSourceUpdateMode.OnPropertyChanged))
+        If _settings IsNot Nothing Then chck_show_labels.DataBindings.Add(New Binding("Checked", _settings, "ShowGridLabels", True, DataSourceUpdateMode.OnPropertyChanged))
 
         'prefix
         txtbx_axis_prefix.DataBindings.Clear()

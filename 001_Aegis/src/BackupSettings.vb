@@ -38,6 +38,19 @@ Public Class BackupSettings
 
     End Sub
 
+    ''' <summary>A backup of the given settings (and, once set, of FlatFileRepository's items).</summary>
+    Public Sub New(settings As GlobalSettings)
+        Me.Settings = settings
+    End Sub
+
+    ''' <summary>
+    ''' Writes the backup archive: the settings files, database items and template folders are
+    ''' gathered in temporary_path (created if missing), then zipped into output_zip_path.
+    ''' </summary>
+    Public Sub CreateZipFileOfSettingFiles(temporary_path As String, output_zip_path As String)
+        Backup(temporary_path, output_zip_path)
+    End Sub
+
     ''' <summary>
     ''' Backup settings to zip file
     ''' </summary>
@@ -60,7 +73,7 @@ Public Class BackupSettings
         ' This file is optional. When it is present, it goes into the same Settings folder as
         ' Settings.ars.
         If File.Exists(AvailableSurpacStringRecordOptions.SerializationFullPath) Then
-            Paths.CopyFile(AvailableSurpacStringRecordOptions.SerializationFullPath, s, True)
+            Paths.CopyFile(AvailableSurpacStringRecordOptions.SerializationFullPath, Path.Combine(s, Path.GetFileName(AvailableSurpacStringRecordOptions.SerializationFullPath)), True)
         End If
 
         If File.Exists(Settings.RepositoryPath) Then
@@ -91,7 +104,7 @@ Public Class BackupSettings
                 Using stream = New GZipStream(New FileStream(new_legend_filename, FileMode.Create), CompressionMode.Compress)
                     ' Each legend is written with the current format version, the same version
                     ' passed for images and repository items.
-                    legend.Write(stream, calmeZo.Aegis.Base.Version.Current)
+                    legend.Write(stream, calmeZo.Aegis.Base.Version.MostRecent)
                 End Using
             Next
         End If
@@ -106,7 +119,7 @@ Public Class BackupSettings
                 Dim new_report_image_filename = GetNewFileName(s, image.ID, setting_report_images_path)
                 'Save image
                 Using stream = New GZipStream(New FileStream(new_report_image_filename, FileMode.Create), CompressionMode.Compress)
-                    image.WriteToStream(stream, calmeZo.Aegis.Base.Version.Current)
+                    image.WriteToStream(stream, calmeZo.Aegis.Base.Version.MostRecent)
                 End Using
             Next
         End If
@@ -166,16 +179,16 @@ Public Class BackupSettings
         End If
 
         s = GetSubFolder(temporary_path, UI_Strings.str_Aegis_settings_folder_CostModels)
-        Paths.CopyDirectory(ProjectConstants.CostModelsPath, s, False)
+        If Directory.Exists(ProjectConstants.CostModelsPath) Then Paths.CopyDirectory(ProjectConstants.CostModelsPath, s, False)
 
         s = GetSubFolder(temporary_path, "SlotPatterns")
-        Paths.CopyDirectory(ProjectConstants.SlotPatternPath, s, False)
+        If Directory.Exists(ProjectConstants.SlotPatternPath) Then Paths.CopyDirectory(ProjectConstants.SlotPatternPath, s, False)
 
         s = GetSubFolder(temporary_path, "Reports")
-        Paths.CopyDirectory(ProjectConstants.ReportPath, s, False)
+        If Directory.Exists(ProjectConstants.ReportPath) Then Paths.CopyDirectory(ProjectConstants.ReportPath, s, False)
 
         s = GetSubFolder(temporary_path, "RingsetTemplates")
-        Paths.CopyDirectory(ProjectConstants.DefaultCreateRingsetFolderPath, s, False)
+        If Directory.Exists(ProjectConstants.DefaultCreateRingsetFolderPath) Then Paths.CopyDirectory(ProjectConstants.DefaultCreateRingsetFolderPath, s, False)
 
         ' Entry names are written as UTF-8 without a byte order mark, so material or mine names
         ' with non-ASCII characters keep their spelling inside the archive.
@@ -246,7 +259,7 @@ Public Class BackupSettings
         ' Disposing the GZipStream also closes the FileStream under it. FileMode.Create replaces
         ' any file already at output_path.
         Using stream = New GZipStream(New FileStream(output_path, FileMode.Create), CompressionMode.Compress)
-            item.Write(stream, calmeZo.Aegis.Base.Version.Current)
+            item.Write(stream, calmeZo.Aegis.Base.Version.MostRecent)
         End Using
     End Sub
 End Class

@@ -24,6 +24,14 @@ Partial Public Class BaseGlobalDisplayUnitsControl
     Public Const PI_IS_PROJECT_METRIC As String = "IsProjectMetric"
     Public Const PI_DISPLAY_BASE_UNITS As String = "DisplayBaseUnits"
 
+    Public Sub New()
+    End Sub
+
+    ''' <summary>A control that shows its values in the units of the settings' active project.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        Me.GlobalSettings = globalSettings
+    End Sub
+
     Public Overrides Property GlobalSettings() As GlobalSettings
         Set(ByVal value As GlobalSettings)
             ' The metric flag is written to the field directly, so no PropertyChanged is raised.

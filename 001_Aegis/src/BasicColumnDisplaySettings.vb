@@ -4,6 +4,18 @@ Imports UUBase.Common.Core.Interfaces
 Partial Public Class BasicColumnDisplaySettings
     Implements INotifyPropertyChanged, IBindableObject
 
+    ''' <summary>A visible column with no identifier or display name.</summary>
+    Public Sub New()
+        Me.New("", "")
+    End Sub
+
+    ''' <summary>A visible column named by its identifier and display name.</summary>
+    Public Sub New(identifier As String, displayName As String)
+        _identifier = identifier
+        _displayName = displayName
+        _visible = True
+    End Sub
+
     ''' <summary>
     ''' Occurs when a property value changes.
     ''' </summary>

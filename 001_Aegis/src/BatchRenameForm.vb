@@ -253,7 +253,7 @@ Public Class BatchRenameForm : Inherits ChildFormSuperClass : Implements INotify
         ' plane.
         Dim lSkewCorrectedDirection As Vector3 = New Vector3(direction.x, direction.y, 0).norm()
 
-        Dim lDirectionUpVector = Vector3.Up.Value
+        Dim lDirectionUpVector = Vector3.Up
 
         ' This sideways vector only shifts the origin, and with an offset of 0 the plane passes
         ' through the given origin.

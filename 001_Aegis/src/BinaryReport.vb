@@ -14,6 +14,21 @@ Public Partial Class BinaryReport
 
 #End Region
 
+#Region "Constructors"
+
+    ''' <summary>The report kept compressed under its name.</summary>
+    Public Sub New(report As Report)
+        _Name = report.ID
+        _Binary = ZipHelper.Compress(report.ToArray(calmeZo.Aegis.Base.Version.MostRecent))
+    End Sub
+
+    ''' <summary>The binary report read from the stream (see Read).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Read(inputStream)
+    End Sub
+
+#End Region
+
 #Region "Methods"
     Public Function RehydrateReport() As Report
         ' Binary holds a compressed serialized report, so it is decompressed before Report reads
@@ -38,7 +53,7 @@ Public Partial Class BinaryReport
 
             ' The renamed report is always saved in the newest layout, whatever layout the block
             ' held before.
-            Me._Binary = ZipHelper.Compress(report.ToArray(Version.Last))
+            Me._Binary = ZipHelper.Compress(report.ToArray(calmeZo.Aegis.Base.Version.MostRecent))
         End Using
     End Sub
 #End Region
@@ -68,8 +83,8 @@ Public Partial Class BinaryReport
 
         Dim binaryToWrite As Byte() = Me.Binary
         ' Only older targets are rebuilt: the block is decompressed and reserialized in that
-        ' release's layout. At Version.Last the stored bytes go out unchanged.
-        If saveAsReleaseVersion < Version.Last Then
+        ' release's layout. At calmeZo.Aegis.Base.Version.MostRecent the stored bytes go out unchanged.
+        If saveAsReleaseVersion < calmeZo.Aegis.Base.Version.MostRecent Then
             Dim reportToWrite As Report = Me.RehydrateReport
             binaryToWrite = ZipHelper.Compress(reportToWrite.ToArray(saveAsReleaseVersion))
         End If

@@ -5,7 +5,7 @@ Public Module BitmapExtensions
         ' In read-only mode every menu image becomes the key icon. Otherwise the original is
         ' returned.
         If Not notReadOnlyMode Then
-            Return calmeZo.GlobalResources.Properties.Resources.key_vertical_16x16
+            Return My.Resources.key_vertical_16x16
         End If
         Return origImage
     End Function

@@ -266,7 +266,7 @@ Partial Class BlastDilutionForm
         Me.ProjectTreeControl1.AllowRename = False
         Me.ProjectTreeControl1.BlastNode.Font = Nothing
         Me.ProjectTreeControl1.BlastNode.Height = 20
-        Me.ProjectTreeControl1.BlastNode.Icon = My.Resources.Icons.blast_16x16
+        Me.ProjectTreeControl1.BlastNode.Icon = My.Resources.Resources.blast_16x16
         Me.ProjectTreeControl1.BlastResultNode.Font = Nothing
         Me.ProjectTreeControl1.BlastResultNode.Height = 20
         Me.ProjectTreeControl1.BlastResultNode.Icon = Nothing
@@ -297,19 +297,19 @@ Partial Class BlastDilutionForm
         Me.ProjectTreeControl1.FieldlNode.Icon = Nothing
         Me.ProjectTreeControl1.GeneralContainerNode.Font = Nothing
         Me.ProjectTreeControl1.GeneralContainerNode.Height = 20
-        Me.ProjectTreeControl1.GeneralContainerNode.Icon = My.Resources.Icons.folder_closed_16x16
-        Me.ProjectTreeControl1.GeneralContainerNode.OpenIcon = My.Resources.Icons.folder_open_16x16
+        Me.ProjectTreeControl1.GeneralContainerNode.Icon = My.Resources.Resources.folder_closed_16x16
+        Me.ProjectTreeControl1.GeneralContainerNode.OpenIcon = My.Resources.Resources.folder_open_16x16
         Me.ProjectTreeControl1.MeshContainerNode.Font = Nothing
         Me.ProjectTreeControl1.MeshContainerNode.Height = 20
-        Me.ProjectTreeControl1.MeshContainerNode.Icon = My.Resources.Icons.wireframe_collection_folder_closed_16x16
-        Me.ProjectTreeControl1.MeshContainerNode.OpenIcon = My.Resources.Icons.wireframe_collection_folder_open_16x16
+        Me.ProjectTreeControl1.MeshContainerNode.Icon = My.Resources.Resources.wireframe_collection_folder_closed_16x16
+        Me.ProjectTreeControl1.MeshContainerNode.OpenIcon = My.Resources.Resources.wireframe_collection_folder_open_16x16
         Me.ProjectTreeControl1.MeshGroupContainerNode.Font = Nothing
         Me.ProjectTreeControl1.MeshGroupContainerNode.Height = 20
-        Me.ProjectTreeControl1.MeshGroupContainerNode.Icon = My.Resources.Icons.meshes_16x16
-        Me.ProjectTreeControl1.MeshGroupContainerNode.OpenIcon = My.Resources.Icons.meshes_16x16
+        Me.ProjectTreeControl1.MeshGroupContainerNode.Icon = My.Resources.Resources.meshes_16x16
+        Me.ProjectTreeControl1.MeshGroupContainerNode.OpenIcon = My.Resources.Resources.meshes_16x16
         Me.ProjectTreeControl1.MeshNode.Font = Nothing
         Me.ProjectTreeControl1.MeshNode.Height = 20
-        Me.ProjectTreeControl1.MeshNode.Icon = My.Resources.Icons.mesh_16x16
+        Me.ProjectTreeControl1.MeshNode.Icon = My.Resources.Resources.mesh_16x16
         Me.ProjectTreeControl1.MineNode.Font = Nothing
         Me.ProjectTreeControl1.MineNode.Height = 20
         Me.ProjectTreeControl1.MineNode.Icon = Nothing
@@ -412,7 +412,7 @@ Partial Class BlastDilutionForm
         '
         'ButtonPrint
         '
-        Me.ButtonPrint.Image = My.Resources.Icons.print_48x48
+        Me.ButtonPrint.Image = My.Resources.Resources.print_48x48
         Me.ButtonPrint.ImageFixedSize = New System.Drawing.Size(32, 32)
         Me.ButtonPrint.Name = "ButtonPrint"
         Me.ButtonPrint.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ButtonSendToPrinter, Me.ButtonCopyClipboard})
@@ -431,7 +431,7 @@ Partial Class BlastDilutionForm
         '
         'btn_export_meshes
         '
-        Me.btn_export_meshes.Image = My.Resources.Icons.mesh_to_project_tree_32x32
+        Me.btn_export_meshes.Image = My.Resources.Resources.mesh_to_project_tree_32x32
         Me.btn_export_meshes.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_export_meshes.Name = "btn_export_meshes"
         Me.btn_export_meshes.SubItemsExpandWidth = 14

@@ -15,7 +15,7 @@ Public Module BlastExtensions
 		' scenario, blast or charge list returns before this, leaving the charges as they
 		' were.
 		If b.Scenario IsNot s Then
-			Throw New Exception(My.Resources.BlastMustHaveCharges)
+			Throw New Exception(My.Resources.UI_Strings.BlastMustHaveCharges)
 		End If
 		' The list is rebuilt from scratch, so charges that no longer carry this blast's index
 		' drop out.

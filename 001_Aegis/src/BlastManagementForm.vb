@@ -314,7 +314,7 @@ Public Class BlastManagementForm
             Return New System.Drawing.Point(Right, Bottom)
         End Get
     End Property
-    Property ControlsEnabled As Boolean
+    Property ControlsEnabled As Boolean Implements IParentForm.ControlsEnabled
     Public Sub focus() Implements IParentForm.focus
         MyBase.Focus()
     End Sub

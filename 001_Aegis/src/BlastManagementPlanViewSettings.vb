@@ -250,10 +250,10 @@ Partial Public Class BlastManagementPlanViewSettings
             If IsNothing(mHolePositionSettings) Then
                 ' The default goes through the setter so the mode-change handler is attached and
                 ' overlay visibility is recomputed. RelativeHoles as the default means overlays
-                ' start hidden.
+                ' start hidden. The hole scale is the plan views' default, as in the timing view's.
                 HolePositionSettings = New HolesPositioningSettings With {
                     .HolePositionMode = HolesPositioningSettings.PositioningType.RelativeHoles,
-                    .HoleScale = PlandesignConstantsDepricate.HOLE_SCALE_DEFAULT
+                    .HoleScale = 10
                     }
             End If
 

@@ -147,7 +147,7 @@ Partial Class BlastPlanViewControl
 		'
 		Me.btn_ringset.AutoExpandOnClick = True
 		Me.btn_ringset.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-		Me.btn_ringset.Image = My.Resources.ImageResources.ringset_16x16
+		Me.btn_ringset.Image = My.Resources.Resources.ringset_16x16
 		Me.btn_ringset.Items = Nothing
 		Me.btn_ringset.Name = "btn_ringset"
 		Me.btn_ringset.SelectedItem = Nothing
@@ -156,7 +156,7 @@ Partial Class BlastPlanViewControl
 		'ButtonItem7
 		'
 		Me.ButtonItem7.AutoExpandOnClick = True
-		Me.ButtonItem7.Image = My.Resources.ImageResources.plane_16x16
+		Me.ButtonItem7.Image = My.Resources.Resources.plane_16x16
 		Me.ButtonItem7.ItemAlignment = DevComponents.DotNetBar.eItemAlignment.Far
 		Me.ButtonItem7.Name = "ButtonItem7"
 		Me.ButtonItem7.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.LabelItem1, Me.btn_zoom_fit, Me.btn_center_viewport, Me.btn_measuring_tool, Me.ButtonItem1, Me.btn_elevation})
@@ -177,7 +177,7 @@ Partial Class BlastPlanViewControl
 		'
 		'btn_zoom_fit
 		'
-		Me.btn_zoom_fit.Image = My.Resources.ImageResources.zoom_fit_16x16
+		Me.btn_zoom_fit.Image = My.Resources.Resources.zoom_fit_16x16
 		Me.btn_zoom_fit.Name = "btn_zoom_fit"
 		resources.ApplyResources(Me.btn_zoom_fit, "btn_zoom_fit")
 		'
@@ -189,7 +189,7 @@ Partial Class BlastPlanViewControl
 		'btn_measuring_tool
 		'
 		Me.btn_measuring_tool.AutoCheckOnClick = True
-		Me.btn_measuring_tool.Image = My.Resources.ImageResources.tool_ruler_16x16
+		Me.btn_measuring_tool.Image = My.Resources.Resources.tool_ruler_16x16
 		Me.btn_measuring_tool.Name = "btn_measuring_tool"
 		resources.ApplyResources(Me.btn_measuring_tool, "btn_measuring_tool")
 		'
@@ -365,7 +365,7 @@ Partial Class BlastPlanViewControl
 		'
 		'btn_cm_zoom_fit
 		'
-		Me.btn_cm_zoom_fit.Image = My.Resources.ImageResources.zoom_fit_16x16
+		Me.btn_cm_zoom_fit.Image = My.Resources.Resources.zoom_fit_16x16
 		Me.btn_cm_zoom_fit.Name = "btn_cm_zoom_fit"
 		resources.ApplyResources(Me.btn_cm_zoom_fit, "btn_cm_zoom_fit")
 		'
@@ -377,7 +377,7 @@ Partial Class BlastPlanViewControl
 		'btn_cm_measure
 		'
 		Me.btn_cm_measure.AutoCheckOnClick = True
-		Me.btn_cm_measure.Image = My.Resources.ImageResources.tool_ruler_16x16
+		Me.btn_cm_measure.Image = My.Resources.Resources.tool_ruler_16x16
 		Me.btn_cm_measure.Name = "btn_cm_measure"
 		resources.ApplyResources(Me.btn_cm_measure, "btn_cm_measure")
 		'

@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Public Class BlastPlanViewItemDisplaySettingsSection
     Inherits AbstractTreeBasedOptionsSection
 
-    Private GridSettingsSection As AxesDisplaySettingsSection
+    Private GridSettingsSection As AxisDisplaySettingsSection
     Private _global As BlastPlanViewItemDisplaySettings
 
 

@@ -22,17 +22,17 @@ Public Class BlastPlanViewItemRendererCoordinator
         rendererDisplaySettings.AddNestedPropertyChangedHandlers(AddressOf onDisplaySettingsUpdated)
 
         ' Without project display settings only the renderer's own changes are watched.
-        If Project.ItemsDisplaySettings Is Nothing Then Return
+        If _item Is Nothing Then Return
 
 
-        Project.ItemsDisplaySettings.DisplaySettings.AddNestedPropertyChangedHandlers(AddressOf OnItemsDisplaySettingsUpdated)
+        _item.DisplaySettings.AddNestedPropertyChangedHandlers(AddressOf OnItemsDisplaySettingsUpdated)
     End Sub
     Public Sub StopMonitoringChanges() Implements ICoordinateRendererSettings.StopMonitoringChanges
         If rendererDisplaySettings IsNot Nothing Then
             rendererDisplaySettings.RemoveNestedPropertyChangedHandlers(AddressOf onDisplaySettingsUpdated)
         End If
-        If Project.ItemsDisplaySettings Is Nothing Then Return
-        Project.ItemsDisplaySettings.DisplaySettings.RemoveNestedPropertyChangedHandlers(AddressOf OnItemsDisplaySettingsUpdated)
+        If _item Is Nothing Then Return
+        _item.DisplaySettings.RemoveNestedPropertyChangedHandlers(AddressOf OnItemsDisplaySettingsUpdated)
     End Sub
 
 #End Region
@@ -53,6 +53,12 @@ Public Class BlastPlanViewItemRendererCoordinator
     End Sub
 
     Private rendererDisplaySettings As StopeRendererDisplaySettings = Nothing
+
+    Private ReadOnly _item As BlastPlanViewItem
+
+    Public Sub New(item As BlastPlanViewItem)
+        _item = item
+    End Sub
     Public Function GetRendererDisplaySettings() As StopeRendererDisplaySettings
         If rendererDisplaySettings Is Nothing Then
             rendererDisplaySettings = New StopeRendererDisplaySettings
@@ -67,26 +73,26 @@ Public Class BlastPlanViewItemRendererCoordinator
     ''' Renderer sections that are Nothing are skipped rather than created.
     ''' </summary>
     Private Sub onDisplaySettingsUpdated()
-        If Not Project.ItemsDisplaySettings Is Nothing AndAlso Not Project.ItemsDisplaySettings.DisplaySettings Is Nothing Then
+        If Not _item Is Nothing AndAlso Not _item.DisplaySettings Is Nothing Then
             If True Then
                 If rendererDisplaySettings Is Nothing Then Return
 
-                Dim s = Project.ItemsDisplaySettings.DisplaySettings.GridSettings
+                Dim s = _item.DisplaySettings.GridSettings
                 If Not rendererDisplaySettings.GridSettings Is Nothing Then
                     rendererDisplaySettings.GridSettings.Load(s)
                 End If
 
-                Dim s1 = Project.ItemsDisplaySettings.DisplaySettings.RingMarkerLineSettings
+                Dim s1 = _item.DisplaySettings.RingMarkerLineSettings
                 If Not rendererDisplaySettings.RingMarkerLineSettings Is Nothing Then
                     rendererDisplaySettings.RingMarkerLineSettings.Load(s1)
                 End If
 
-                Dim s2 = Project.ItemsDisplaySettings.DisplaySettings.WireframeRenderSettings
+                Dim s2 = _item.DisplaySettings.WireframeRenderSettings
                 If Not rendererDisplaySettings.WireframeRenderSettings Is Nothing Then
                     rendererDisplaySettings.WireframeRenderSettings.Load(s2)
                 End If
 
-                Dim s3 = Project.ItemsDisplaySettings.DisplaySettings.PolylineRenderSettings
+                Dim s3 = _item.DisplaySettings.PolylineRenderSettings
                 If Not rendererDisplaySettings.PolylineRenderSettings Is Nothing Then
                     rendererDisplaySettings.PolylineRenderSettings.Load(s3)
                 End If

@@ -85,6 +85,9 @@ Public MustInherit Class BorderReportItem
 
     Public MustOverride Sub Draw(ByVal g As Graphics) Implements IReportItem.Draw
 
+    ''' <summary>The name the item shows in the report editor (each kind of item gives its own).</summary>
+    Public MustOverride ReadOnly Property ItemName As String Implements IReportItem.ItemName
+
 #End Region
 
 #Region " Location Property "
@@ -95,13 +98,13 @@ Public MustInherit Class BorderReportItem
 
 #End Region
 
-    Public Overridable WriteOnly Property [PageReference]() As ReportPage
+    Public Overridable WriteOnly Property [PageReference]() As ReportPage Implements IReportItem.PageReference
         Set(ByVal Value As ReportPage)
             'do nothing
         End Set
     End Property
 
-    Public Overridable WriteOnly Property [ReportSettings]() As ReportSettings
+    Public Overridable WriteOnly Property [ReportSettings]() As ReportSettings Implements IReportItem.ReportSettings
         Set(ByVal value As ReportSettings)
             _reportSettings = value
         End Set
@@ -387,7 +390,7 @@ Public MustInherit Class BorderReportItem
     ''' by Height + 1 pixels; a 100 x 50 item gives a 101 x 51 image, so the right and bottom border
     ''' edges are kept.
     ''' </summary>
-    Public Sub DrawToImageFile(ByVal file_name As String, ByVal file_format As Imaging.ImageFormat, Optional ByVal allow_transparent As Boolean = True) Implements IReportItem.DrawToImageFile
+    Public Sub DrawToImageFile(ByVal file_name As String, ByVal file_format As Imaging.ImageFormat, Optional ByVal allow_transparent As Boolean = True)
         Dim output_bitmap As New Bitmap(Size.Width + 1, Size.Height + 1)
         Using g As Graphics = Graphics.FromImage(output_bitmap)
             ' JPEG stores no alpha, so the background is filled white whenever transparency is

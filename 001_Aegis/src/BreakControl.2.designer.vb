@@ -197,7 +197,7 @@ Partial Class BreakControl
         '
         Me.tab_chart_by_variance.AttachedControl = Me.SuperTabControlPanel2
         Me.tab_chart_by_variance.GlobalItem = False
-        Me.tab_chart_by_variance.Image = Global.Aegis.My.Resources.az.charts_16x16
+        Me.tab_chart_by_variance.Image = Global.Aegis.My.Resources.Resources.charts_16x16
         Me.tab_chart_by_variance.Name = "tab_chart_by_variance"
         SuperTabLinearGradientColorTable1.AdaptiveGradient = New System.Nullable(Of Boolean)(True)
         SuperTabLinearGradientColorTable1.Colors = New System.Drawing.Color() {System.Drawing.Color.White, System.Drawing.Color.Transparent}
@@ -320,7 +320,7 @@ Partial Class BreakControl
         resources.ApplyResources(Me.dui_break_radius, "dui_break_radius")
         Me.dui_break_radius.MinBaseValue = 0.0R
         Me.dui_break_radius.Name = "dui_break_radius"
-        Me.dui_break_radius.NumberOfSignificantDigits = 0
+        Me.dui_break_radius.DisplayedDigits = 0
         Me.dui_break_radius.PushButtonEnabled = True
         Me.dui_break_radius.PushButtonImage = Nothing
         Me.dui_break_radius.TabStop = False
@@ -379,7 +379,7 @@ Partial Class BreakControl
         '
         Me.tab_results.AttachedControl = Me.SuperTabControlPanel1
         Me.tab_results.GlobalItem = False
-        Me.tab_results.Image = Global.Aegis.My.Resources.az.table_16x16
+        Me.tab_results.Image = Global.Aegis.My.Resources.Resources.table_16x16
         Me.tab_results.Name = "tab_results"
         SuperTabLinearGradientColorTable2.AdaptiveGradient = New System.Nullable(Of Boolean)(True)
         SuperTabLinearGradientColorTable2.Colors = New System.Drawing.Color() {System.Drawing.Color.White, System.Drawing.Color.Transparent}
@@ -409,7 +409,7 @@ Partial Class BreakControl
         '
         Me.tab_chart_by_extent.AttachedControl = Me.SuperTabControlPanel3
         Me.tab_chart_by_extent.GlobalItem = False
-        Me.tab_chart_by_extent.Image = Global.Aegis.My.Resources.az.charts_16x16
+        Me.tab_chart_by_extent.Image = Global.Aegis.My.Resources.Resources.charts_16x16
         Me.tab_chart_by_extent.Name = "tab_chart_by_extent"
         SuperTabLinearGradientColorTable3.AdaptiveGradient = New System.Nullable(Of Boolean)(True)
         SuperTabLinearGradientColorTable3.Colors = New System.Drawing.Color() {System.Drawing.Color.White, System.Drawing.Color.Transparent}
@@ -531,7 +531,7 @@ Partial Class BreakControl
         Me.dui_impulse_force.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_impulse_force, "dui_impulse_force")
         Me.dui_impulse_force.Name = "dui_impulse_force"
-        Me.dui_impulse_force.NumberOfSignificantDigits = 0
+        Me.dui_impulse_force.DisplayedDigits = 0
         Me.dui_impulse_force.PushButtonEnabled = True
         Me.dui_impulse_force.PushButtonImage = Nothing
         Me.dui_impulse_force.TabStop = False
@@ -561,7 +561,7 @@ Partial Class BreakControl
         Me.dui_internal_surface_area.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_internal_surface_area, "dui_internal_surface_area")
         Me.dui_internal_surface_area.Name = "dui_internal_surface_area"
-        Me.dui_internal_surface_area.NumberOfSignificantDigits = 0
+        Me.dui_internal_surface_area.DisplayedDigits = 0
         Me.dui_internal_surface_area.PushButtonEnabled = True
         Me.dui_internal_surface_area.PushButtonImage = Nothing
         Me.dui_internal_surface_area.TabStop = False
@@ -576,7 +576,7 @@ Partial Class BreakControl
         Me.dui_unit_charge_energy.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_unit_charge_energy, "dui_unit_charge_energy")
         Me.dui_unit_charge_energy.Name = "dui_unit_charge_energy"
-        Me.dui_unit_charge_energy.NumberOfSignificantDigits = 0
+        Me.dui_unit_charge_energy.DisplayedDigits = 0
         Me.dui_unit_charge_energy.PushButtonEnabled = True
         Me.dui_unit_charge_energy.PushButtonImage = Nothing
         Me.dui_unit_charge_energy.TabStop = False
@@ -605,7 +605,7 @@ Partial Class BreakControl
         Me.dui_time_to_free_face.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_time_to_free_face, "dui_time_to_free_face")
         Me.dui_time_to_free_face.Name = "dui_time_to_free_face"
-        Me.dui_time_to_free_face.NumberOfSignificantDigits = 0
+        Me.dui_time_to_free_face.DisplayedDigits = 0
         Me.dui_time_to_free_face.PushButtonEnabled = True
         Me.dui_time_to_free_face.PushButtonImage = Nothing
         Me.dui_time_to_free_face.TabStop = False
@@ -634,7 +634,7 @@ Partial Class BreakControl
         Me.dui_unit_charge_weight.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_unit_charge_weight, "dui_unit_charge_weight")
         Me.dui_unit_charge_weight.Name = "dui_unit_charge_weight"
-        Me.dui_unit_charge_weight.NumberOfSignificantDigits = 0
+        Me.dui_unit_charge_weight.DisplayedDigits = 0
         Me.dui_unit_charge_weight.PushButtonEnabled = True
         Me.dui_unit_charge_weight.PushButtonImage = Nothing
         Me.dui_unit_charge_weight.TabStop = False
@@ -649,7 +649,7 @@ Partial Class BreakControl
         Me.dui_unit_charge_length.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_unit_charge_length, "dui_unit_charge_length")
         Me.dui_unit_charge_length.Name = "dui_unit_charge_length"
-        Me.dui_unit_charge_length.NumberOfSignificantDigits = 0
+        Me.dui_unit_charge_length.DisplayedDigits = 0
         Me.dui_unit_charge_length.PushButtonEnabled = True
         Me.dui_unit_charge_length.PushButtonImage = Nothing
         Me.dui_unit_charge_length.TabStop = False
@@ -671,7 +671,7 @@ Partial Class BreakControl
         Me.dui_unit_charge_volume.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_unit_charge_volume, "dui_unit_charge_volume")
         Me.dui_unit_charge_volume.Name = "dui_unit_charge_volume"
-        Me.dui_unit_charge_volume.NumberOfSignificantDigits = 0
+        Me.dui_unit_charge_volume.DisplayedDigits = 0
         Me.dui_unit_charge_volume.PushButtonEnabled = True
         Me.dui_unit_charge_volume.PushButtonImage = Nothing
         Me.dui_unit_charge_volume.TabStop = False
@@ -724,7 +724,7 @@ Partial Class BreakControl
         Me.dui_thermochemical_pressure.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_thermochemical_pressure, "dui_thermochemical_pressure")
         Me.dui_thermochemical_pressure.Name = "dui_thermochemical_pressure"
-        Me.dui_thermochemical_pressure.NumberOfSignificantDigits = 0
+        Me.dui_thermochemical_pressure.DisplayedDigits = 0
         Me.dui_thermochemical_pressure.PushButtonEnabled = True
         Me.dui_thermochemical_pressure.PushButtonImage = Nothing
         Me.dui_thermochemical_pressure.TabStop = False
@@ -746,7 +746,7 @@ Partial Class BreakControl
         Me.dui_explosive_detonation_pressure.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_explosive_detonation_pressure, "dui_explosive_detonation_pressure")
         Me.dui_explosive_detonation_pressure.Name = "dui_explosive_detonation_pressure"
-        Me.dui_explosive_detonation_pressure.NumberOfSignificantDigits = 0
+        Me.dui_explosive_detonation_pressure.DisplayedDigits = 0
         Me.dui_explosive_detonation_pressure.PushButtonEnabled = True
         Me.dui_explosive_detonation_pressure.PushButtonImage = Nothing
         Me.dui_explosive_detonation_pressure.TabStop = False
@@ -806,7 +806,7 @@ Partial Class BreakControl
         Me.dui_dynamic_compressive_strength.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_dynamic_compressive_strength, "dui_dynamic_compressive_strength")
         Me.dui_dynamic_compressive_strength.Name = "dui_dynamic_compressive_strength"
-        Me.dui_dynamic_compressive_strength.NumberOfSignificantDigits = 0
+        Me.dui_dynamic_compressive_strength.DisplayedDigits = 0
         Me.dui_dynamic_compressive_strength.PushButtonEnabled = True
         Me.dui_dynamic_compressive_strength.PushButtonImage = Nothing
         Me.dui_dynamic_compressive_strength.TabStop = False
@@ -827,7 +827,7 @@ Partial Class BreakControl
         Me.dui_pwave.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_pwave, "dui_pwave")
         Me.dui_pwave.Name = "dui_pwave"
-        Me.dui_pwave.NumberOfSignificantDigits = 0
+        Me.dui_pwave.DisplayedDigits = 0
         Me.dui_pwave.PushButtonEnabled = True
         Me.dui_pwave.PushButtonImage = Nothing
         Me.dui_pwave.TabStop = False
@@ -842,7 +842,7 @@ Partial Class BreakControl
         Me.dui_swave.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_swave, "dui_swave")
         Me.dui_swave.Name = "dui_swave"
-        Me.dui_swave.NumberOfSignificantDigits = 0
+        Me.dui_swave.DisplayedDigits = 0
         Me.dui_swave.PushButtonEnabled = True
         Me.dui_swave.PushButtonImage = Nothing
         Me.dui_swave.TabStop = False
@@ -869,7 +869,7 @@ Partial Class BreakControl
         Me.dui_crack_velocity.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_crack_velocity, "dui_crack_velocity")
         Me.dui_crack_velocity.Name = "dui_crack_velocity"
-        Me.dui_crack_velocity.NumberOfSignificantDigits = 3
+        Me.dui_crack_velocity.DisplayedDigits = 3
         Me.dui_crack_velocity.PushButtonEnabled = True
         Me.dui_crack_velocity.PushButtonImage = Nothing
         Me.dui_crack_velocity.TabStop = False
@@ -896,7 +896,7 @@ Partial Class BreakControl
         Me.dui_dynamic_tensile_strength.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_dynamic_tensile_strength, "dui_dynamic_tensile_strength")
         Me.dui_dynamic_tensile_strength.Name = "dui_dynamic_tensile_strength"
-        Me.dui_dynamic_tensile_strength.NumberOfSignificantDigits = 0
+        Me.dui_dynamic_tensile_strength.DisplayedDigits = 0
         Me.dui_dynamic_tensile_strength.PushButtonEnabled = True
         Me.dui_dynamic_tensile_strength.PushButtonImage = Nothing
         Me.dui_dynamic_tensile_strength.TabStop = False
@@ -911,7 +911,7 @@ Partial Class BreakControl
         Me.dui_rock_density.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_rock_density, "dui_rock_density")
         Me.dui_rock_density.Name = "dui_rock_density"
-        Me.dui_rock_density.NumberOfSignificantDigits = 3
+        Me.dui_rock_density.DisplayedDigits = 3
         Me.dui_rock_density.PushButtonEnabled = True
         Me.dui_rock_density.PushButtonImage = Nothing
         Me.dui_rock_density.TabStop = False
@@ -950,12 +950,12 @@ Partial Class BreakControl
         Me.dui_static_compressive_strength.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_static_compressive_strength, "dui_static_compressive_strength")
         Me.dui_static_compressive_strength.Name = "dui_static_compressive_strength"
-        Me.dui_static_compressive_strength.NumberOfSignificantDigits = 0
+        Me.dui_static_compressive_strength.DisplayedDigits = 0
         Me.dui_static_compressive_strength.PushButtonEnabled = True
         Me.dui_static_compressive_strength.PushButtonImage = CType(resources.GetObject("dui_static_compressive_strength.PushButtonImage"), System.Drawing.Image)
         Me.dui_static_compressive_strength.ShowRequiredInputHighlight = True
         Me.dui_static_compressive_strength.TabStop = False
-        Me.dui_static_compressive_strength.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.SetValueToZero
+        Me.dui_static_compressive_strength.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.Zero
         Me.dui_static_compressive_strength.WidthOfUnitSelector = 56
         '
         'panel_sts
@@ -1005,7 +1005,7 @@ Partial Class BreakControl
         Me.dui_static_tensile_strength.ShowPushButton = True
         Me.dui_static_tensile_strength.ShowRequiredInputHighlight = True
         Me.dui_static_tensile_strength.TabStop = False
-        Me.dui_static_tensile_strength.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.SetValueToZero
+        Me.dui_static_tensile_strength.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.Zero
         Me.dui_static_tensile_strength.WidthOfUnitSelector = 56
         '
         'PanelEx2
@@ -1123,7 +1123,7 @@ Partial Class BreakControl
         Me.dui_bulk_internal_energy.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_bulk_internal_energy, "dui_bulk_internal_energy")
         Me.dui_bulk_internal_energy.Name = "dui_bulk_internal_energy"
-        Me.dui_bulk_internal_energy.NumberOfSignificantDigits = 0
+        Me.dui_bulk_internal_energy.DisplayedDigits = 0
         Me.dui_bulk_internal_energy.PushButtonEnabled = True
         Me.dui_bulk_internal_energy.PushButtonImage = Nothing
         Me.dui_bulk_internal_energy.TabStop = False
@@ -1150,7 +1150,7 @@ Partial Class BreakControl
         Me.dui_detonation_velocity.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_detonation_velocity, "dui_detonation_velocity")
         Me.dui_detonation_velocity.Name = "dui_detonation_velocity"
-        Me.dui_detonation_velocity.NumberOfSignificantDigits = 0
+        Me.dui_detonation_velocity.DisplayedDigits = 0
         Me.dui_detonation_velocity.PushButtonEnabled = True
         Me.dui_detonation_velocity.PushButtonImage = Nothing
         Me.dui_detonation_velocity.TabStop = False
@@ -1171,7 +1171,7 @@ Partial Class BreakControl
         Me.dui_explosive_density.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_explosive_density, "dui_explosive_density")
         Me.dui_explosive_density.Name = "dui_explosive_density"
-        Me.dui_explosive_density.NumberOfSignificantDigits = 3
+        Me.dui_explosive_density.DisplayedDigits = 3
         Me.dui_explosive_density.PushButtonEnabled = True
         Me.dui_explosive_density.PushButtonImage = Nothing
         Me.dui_explosive_density.TabStop = False
@@ -1186,7 +1186,7 @@ Partial Class BreakControl
         Me.dui_vod_at_mid_range_diameter.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_vod_at_mid_range_diameter, "dui_vod_at_mid_range_diameter")
         Me.dui_vod_at_mid_range_diameter.Name = "dui_vod_at_mid_range_diameter"
-        Me.dui_vod_at_mid_range_diameter.NumberOfSignificantDigits = 0
+        Me.dui_vod_at_mid_range_diameter.DisplayedDigits = 0
         Me.dui_vod_at_mid_range_diameter.PushButtonEnabled = True
         Me.dui_vod_at_mid_range_diameter.PushButtonImage = Nothing
         Me.dui_vod_at_mid_range_diameter.TabStop = False
@@ -1201,7 +1201,7 @@ Partial Class BreakControl
         Me.dui_ideal_vod.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_ideal_vod, "dui_ideal_vod")
         Me.dui_ideal_vod.Name = "dui_ideal_vod"
-        Me.dui_ideal_vod.NumberOfSignificantDigits = 0
+        Me.dui_ideal_vod.DisplayedDigits = 0
         Me.dui_ideal_vod.PushButtonEnabled = True
         Me.dui_ideal_vod.PushButtonImage = Nothing
         Me.dui_ideal_vod.TabStop = False
@@ -1234,7 +1234,7 @@ Partial Class BreakControl
         Me.dui_charge_diameter.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_charge_diameter, "dui_charge_diameter")
         Me.dui_charge_diameter.Name = "dui_charge_diameter"
-        Me.dui_charge_diameter.NumberOfSignificantDigits = 3
+        Me.dui_charge_diameter.DisplayedDigits = 3
         Me.dui_charge_diameter.PushButtonEnabled = True
         Me.dui_charge_diameter.PushButtonImage = Nothing
         Me.dui_charge_diameter.TabStop = False
@@ -1365,9 +1365,9 @@ Partial Class BreakControl
         Me.dui_hole_spacing_overlap.MaxBaseValue = 1.0R
         Me.dui_hole_spacing_overlap.MinBaseValue = 0.0R
         Me.dui_hole_spacing_overlap.Name = "dui_hole_spacing_overlap"
-        Me.dui_hole_spacing_overlap.NumberOfSignificantDigits = 3
+        Me.dui_hole_spacing_overlap.DisplayedDigits = 3
         Me.dui_hole_spacing_overlap.PushButtonEnabled = True
-        Me.dui_hole_spacing_overlap.PushButtonImage = Global.Aegis.My.Resources.az.edit_input_box_16x16
+        Me.dui_hole_spacing_overlap.PushButtonImage = Global.Aegis.My.Resources.Resources.edit_input_box_16x16
         Me.dui_hole_spacing_overlap.PushButtonTooltip = "Click to edit Spacing Overlap value"
         Me.dui_hole_spacing_overlap.ShowRequiredInputHighlight = True
         Me.dui_hole_spacing_overlap.WidthOfUnitSelector = 56
@@ -1400,9 +1400,9 @@ Partial Class BreakControl
         Me.dui_burden_overlap.MaxBaseValue = 1.0R
         Me.dui_burden_overlap.MinBaseValue = 0.0R
         Me.dui_burden_overlap.Name = "dui_burden_overlap"
-        Me.dui_burden_overlap.NumberOfSignificantDigits = 3
+        Me.dui_burden_overlap.DisplayedDigits = 3
         Me.dui_burden_overlap.PushButtonEnabled = True
-        Me.dui_burden_overlap.PushButtonImage = Global.Aegis.My.Resources.az.edit_input_box_16x16
+        Me.dui_burden_overlap.PushButtonImage = Global.Aegis.My.Resources.Resources.edit_input_box_16x16
         Me.dui_burden_overlap.PushButtonTooltip = "Click to edit Burden Overlap value"
         Me.dui_burden_overlap.ShowRequiredInputHighlight = True
         Me.dui_burden_overlap.WidthOfUnitSelector = 56
@@ -1461,11 +1461,11 @@ Partial Class BreakControl
         Me.dui_current_pattern_sb_ratio.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_current_pattern_sb_ratio, "dui_current_pattern_sb_ratio")
         Me.dui_current_pattern_sb_ratio.Name = "dui_current_pattern_sb_ratio"
-        Me.dui_current_pattern_sb_ratio.NumberOfSignificantDigits = 3
+        Me.dui_current_pattern_sb_ratio.DisplayedDigits = 3
         Me.dui_current_pattern_sb_ratio.PushButtonEnabled = True
         Me.dui_current_pattern_sb_ratio.PushButtonImage = Nothing
         Me.dui_current_pattern_sb_ratio.TabStop = False
-        Me.dui_current_pattern_sb_ratio.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.SetValueToZero
+        Me.dui_current_pattern_sb_ratio.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.Zero
         Me.dui_current_pattern_sb_ratio.WidthOfUnitSelector = 56
         '
         'LabelX14
@@ -1493,10 +1493,10 @@ Partial Class BreakControl
         resources.ApplyResources(Me.dui_spacing, "dui_spacing")
         Me.dui_spacing.MinBaseValue = 0.0R
         Me.dui_spacing.Name = "dui_spacing"
-        Me.dui_spacing.NumberOfSignificantDigits = 0
+        Me.dui_spacing.DisplayedDigits = 0
         Me.dui_spacing.PushButtonChecked = True
         Me.dui_spacing.PushButtonEnabled = True
-        Me.dui_spacing.PushButtonImage = Global.Aegis.My.Resources.az.edit_input_box_16x16
+        Me.dui_spacing.PushButtonImage = Global.Aegis.My.Resources.Resources.edit_input_box_16x16
         Me.dui_spacing.PushButtonTooltip = "Allow changing of line spacing from original pattern design"
         Me.dui_spacing.ShowPushButton = True
         Me.dui_spacing.ShowRequiredInputHighlight = True
@@ -1512,10 +1512,10 @@ Partial Class BreakControl
         resources.ApplyResources(Me.dui_burden, "dui_burden")
         Me.dui_burden.MinBaseValue = 0.0R
         Me.dui_burden.Name = "dui_burden"
-        Me.dui_burden.NumberOfSignificantDigits = 0
+        Me.dui_burden.DisplayedDigits = 0
         Me.dui_burden.PushButtonChecked = True
         Me.dui_burden.PushButtonEnabled = True
-        Me.dui_burden.PushButtonImage = Global.Aegis.My.Resources.az.edit_input_box_16x16
+        Me.dui_burden.PushButtonImage = Global.Aegis.My.Resources.Resources.edit_input_box_16x16
         Me.dui_burden.PushButtonTooltip = "Allow changing of line spacing from original pattern design"
         Me.dui_burden.ShowPushButton = True
         Me.dui_burden.ShowRequiredInputHighlight = True
@@ -1559,11 +1559,11 @@ Partial Class BreakControl
         Me.dui_hole_diameter.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_hole_diameter, "dui_hole_diameter")
         Me.dui_hole_diameter.Name = "dui_hole_diameter"
-        Me.dui_hole_diameter.NumberOfSignificantDigits = 3
+        Me.dui_hole_diameter.DisplayedDigits = 3
         Me.dui_hole_diameter.PushButtonEnabled = True
         Me.dui_hole_diameter.PushButtonImage = Nothing
         Me.dui_hole_diameter.ShowRequiredInputHighlight = True
-        Me.dui_hole_diameter.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.SetValueToZero
+        Me.dui_hole_diameter.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.Zero
         Me.dui_hole_diameter.WidthOfUnitSelector = 56
         '
         'LabelX12

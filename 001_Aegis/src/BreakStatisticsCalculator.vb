@@ -51,6 +51,35 @@ Partial Public Class BreakStatisticsCalculator
         Me.New(globalSettings, name, unitConverter, unitIndex, minimumValue, maximumValue)
         Me.setDataPoints(dataValues)
     End Sub
+
+    Public Sub New(ByVal globalSettings As GlobalSettings, ByVal name As String, ByVal unitConverter As UnitConverter, ByVal unitIndex As Integer, ByVal minimumValue As Double, ByVal maximumValue As Double)
+        InitializeComponent()
+        _global = globalSettings
+        Text = name
+        _min_val = minimumValue
+        _max_val = maximumValue
+        ' The values are shown in the unit of the given index.
+        If unitConverter IsNot Nothing Then
+            _unit_converter = CType(unitConverter.Clone(), UnitConverter)
+            _unit_converter.TargetIndex = unitIndex
+        End If
+        setupContext()
+    End Sub
+
+    ''' <summary>
+    ''' The same, with the data points and their comments and times taken from a data set.
+    ''' </summary>
+    Public Sub New(ByVal globalSettings As GlobalSettings, ByVal name As String, ByVal dataSet As AnnotatedDataSet, ByVal unitConverter As UnitConverter, ByVal unitIndex As Integer, Optional ByVal minimumValue As Double = Double.NegativeInfinity, Optional ByVal maximumValue As Double = Double.PositiveInfinity)
+        Me.New(globalSettings, name, unitConverter, unitIndex, minimumValue, maximumValue)
+        Me.setDataFromAnnotatedDataSet(dataSet)
+    End Sub
+
+    ''' <summary>
+    ''' The same, in the unit converter and unit of the input the data set belongs to.
+    ''' </summary>
+    Public Sub New(ByVal globalSettings As GlobalSettings, ByVal name As String, ByVal dataSet As AnnotatedDataSet, ByVal input As IDisplayDecimalsWithUnits, Optional ByVal minimumValue As Double = Double.NegativeInfinity, Optional ByVal maximumValue As Double = Double.PositiveInfinity)
+        Me.New(globalSettings, name, dataSet, input.UnitConverter, input.DisplayUnit, minimumValue, maximumValue)
+    End Sub
 #End Region 'Constructors
 
 #Region "Initialization and Clean-up Methods"

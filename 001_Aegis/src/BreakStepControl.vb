@@ -287,7 +287,7 @@ Partial Public Class BreakStepControl
         resources.ApplyResources(Me.dui_break_radius, "dui_break_radius")
         Me.dui_break_radius.MinBaseValue = 0R
         Me.dui_break_radius.Name = "dui_break_radius"
-        Me.dui_break_radius.NumberOfSignificantDigits = 0
+        Me.dui_break_radius.DisplayedDigits = 0
         Me.dui_break_radius.PushButtonEnabled = True
         Me.dui_break_radius.PushButtonImage = Nothing
         Me.dui_break_radius.TabStop = False
@@ -451,7 +451,7 @@ Partial Public Class BreakStepControl
         Me.dui_impulse_force.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_impulse_force, "dui_impulse_force")
         Me.dui_impulse_force.Name = "dui_impulse_force"
-        Me.dui_impulse_force.NumberOfSignificantDigits = 0
+        Me.dui_impulse_force.DisplayedDigits = 0
         Me.dui_impulse_force.PushButtonEnabled = True
         Me.dui_impulse_force.PushButtonImage = Nothing
         Me.dui_impulse_force.TabStop = False
@@ -472,7 +472,7 @@ Partial Public Class BreakStepControl
         Me.dui_internal_surface_area.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_internal_surface_area, "dui_internal_surface_area")
         Me.dui_internal_surface_area.Name = "dui_internal_surface_area"
-        Me.dui_internal_surface_area.NumberOfSignificantDigits = 0
+        Me.dui_internal_surface_area.DisplayedDigits = 0
         Me.dui_internal_surface_area.PushButtonEnabled = True
         Me.dui_internal_surface_area.PushButtonImage = Nothing
         Me.dui_internal_surface_area.TabStop = False
@@ -484,7 +484,7 @@ Partial Public Class BreakStepControl
         Me.dui_unit_charge_energy.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_unit_charge_energy, "dui_unit_charge_energy")
         Me.dui_unit_charge_energy.Name = "dui_unit_charge_energy"
-        Me.dui_unit_charge_energy.NumberOfSignificantDigits = 0
+        Me.dui_unit_charge_energy.DisplayedDigits = 0
         Me.dui_unit_charge_energy.PushButtonEnabled = True
         Me.dui_unit_charge_energy.PushButtonImage = Nothing
         Me.dui_unit_charge_energy.TabStop = False
@@ -504,7 +504,7 @@ Partial Public Class BreakStepControl
         Me.dui_time_to_free_face.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_time_to_free_face, "dui_time_to_free_face")
         Me.dui_time_to_free_face.Name = "dui_time_to_free_face"
-        Me.dui_time_to_free_face.NumberOfSignificantDigits = 0
+        Me.dui_time_to_free_face.DisplayedDigits = 0
         Me.dui_time_to_free_face.PushButtonEnabled = True
         Me.dui_time_to_free_face.PushButtonImage = Nothing
         Me.dui_time_to_free_face.TabStop = False
@@ -524,7 +524,7 @@ Partial Public Class BreakStepControl
         Me.dui_unit_charge_weight.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_unit_charge_weight, "dui_unit_charge_weight")
         Me.dui_unit_charge_weight.Name = "dui_unit_charge_weight"
-        Me.dui_unit_charge_weight.NumberOfSignificantDigits = 0
+        Me.dui_unit_charge_weight.DisplayedDigits = 0
         Me.dui_unit_charge_weight.PushButtonEnabled = True
         Me.dui_unit_charge_weight.PushButtonImage = Nothing
         Me.dui_unit_charge_weight.TabStop = False
@@ -536,7 +536,7 @@ Partial Public Class BreakStepControl
         Me.dui_unit_charge_length.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_unit_charge_length, "dui_unit_charge_length")
         Me.dui_unit_charge_length.Name = "dui_unit_charge_length"
-        Me.dui_unit_charge_length.NumberOfSignificantDigits = 0
+        Me.dui_unit_charge_length.DisplayedDigits = 0
         Me.dui_unit_charge_length.PushButtonEnabled = True
         Me.dui_unit_charge_length.PushButtonImage = Nothing
         Me.dui_unit_charge_length.TabStop = False
@@ -552,7 +552,7 @@ Partial Public Class BreakStepControl
         Me.dui_unit_charge_volume.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_unit_charge_volume, "dui_unit_charge_volume")
         Me.dui_unit_charge_volume.Name = "dui_unit_charge_volume"
-        Me.dui_unit_charge_volume.NumberOfSignificantDigits = 0
+        Me.dui_unit_charge_volume.DisplayedDigits = 0
         Me.dui_unit_charge_volume.PushButtonEnabled = True
         Me.dui_unit_charge_volume.PushButtonImage = Nothing
         Me.dui_unit_charge_volume.TabStop = False
@@ -593,7 +593,7 @@ Partial Public Class BreakStepControl
         Me.dui_thermochemical_pressure.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_thermochemical_pressure, "dui_thermochemical_pressure")
         Me.dui_thermochemical_pressure.Name = "dui_thermochemical_pressure"
-        Me.dui_thermochemical_pressure.NumberOfSignificantDigits = 0
+        Me.dui_thermochemical_pressure.DisplayedDigits = 0
         Me.dui_thermochemical_pressure.PushButtonEnabled = True
         Me.dui_thermochemical_pressure.PushButtonImage = Nothing
         Me.dui_thermochemical_pressure.TabStop = False
@@ -609,7 +609,7 @@ Partial Public Class BreakStepControl
         Me.dui_explosive_detonation_pressure.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_explosive_detonation_pressure, "dui_explosive_detonation_pressure")
         Me.dui_explosive_detonation_pressure.Name = "dui_explosive_detonation_pressure"
-        Me.dui_explosive_detonation_pressure.NumberOfSignificantDigits = 0
+        Me.dui_explosive_detonation_pressure.DisplayedDigits = 0
         Me.dui_explosive_detonation_pressure.PushButtonEnabled = True
         Me.dui_explosive_detonation_pressure.PushButtonImage = Nothing
         Me.dui_explosive_detonation_pressure.TabStop = False
@@ -647,12 +647,12 @@ Partial Public Class BreakStepControl
         Me.dui_static_compressive_strength.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_static_compressive_strength, "dui_static_compressive_strength")
         Me.dui_static_compressive_strength.Name = "dui_static_compressive_strength"
-        Me.dui_static_compressive_strength.NumberOfSignificantDigits = 0
+        Me.dui_static_compressive_strength.DisplayedDigits = 0
         Me.dui_static_compressive_strength.PushButtonEnabled = True
         Me.dui_static_compressive_strength.PushButtonImage = CType(resources.GetObject("dui_static_compressive_strength.PushButtonImage"), System.Drawing.Image)
         Me.dui_static_compressive_strength.ShowRequiredInputHighlight = True
         Me.dui_static_compressive_strength.TabStop = False
-        Me.dui_static_compressive_strength.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.RevertToPreviousValue
+        Me.dui_static_compressive_strength.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.PreviousValue
         Me.dui_static_compressive_strength.WidthOfUnitSelector = 56
         resources.ApplyResources(Me.panel_sts, "panel_sts")
         Me.panel_sts.CanvasColor = System.Drawing.SystemColors.Control
@@ -679,7 +679,7 @@ Partial Public Class BreakStepControl
         Me.dui_static_tensile_strength.ShowPushButton = True
         Me.dui_static_tensile_strength.ShowRequiredInputHighlight = True
         Me.dui_static_tensile_strength.TabStop = False
-        Me.dui_static_tensile_strength.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.RevertToPreviousValue
+        Me.dui_static_tensile_strength.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.PreviousValue
         Me.dui_static_tensile_strength.WidthOfUnitSelector = 56
         resources.ApplyResources(Me.Label2, "Label2")
         Me.Label2.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
@@ -744,7 +744,7 @@ Partial Public Class BreakStepControl
         Me.dui_charge_diameter.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_charge_diameter, "dui_charge_diameter")
         Me.dui_charge_diameter.Name = "dui_charge_diameter"
-        Me.dui_charge_diameter.NumberOfSignificantDigits = 3
+        Me.dui_charge_diameter.DisplayedDigits = 3
         Me.dui_charge_diameter.PushButtonEnabled = True
         Me.dui_charge_diameter.PushButtonImage = Nothing
         Me.dui_charge_diameter.TabStop = False
@@ -830,7 +830,7 @@ Partial Public Class BreakStepControl
         Me.dui_hole_spacing_overlap.MaxBaseValue = 1.0R
         Me.dui_hole_spacing_overlap.MinBaseValue = 0R
         Me.dui_hole_spacing_overlap.Name = "dui_hole_spacing_overlap"
-        Me.dui_hole_spacing_overlap.NumberOfSignificantDigits = 3
+        Me.dui_hole_spacing_overlap.DisplayedDigits = 3
         Me.dui_hole_spacing_overlap.PushButtonEnabled = True
         Me.dui_hole_spacing_overlap.PushButtonImage = My.Resources.edit_input_box_16x16
         Me.dui_hole_spacing_overlap.PushButtonTooltip = ""
@@ -859,7 +859,7 @@ Partial Public Class BreakStepControl
         Me.dui_burden_overlap.MaxBaseValue = 1.0R
         Me.dui_burden_overlap.MinBaseValue = 0R
         Me.dui_burden_overlap.Name = "dui_burden_overlap"
-        Me.dui_burden_overlap.NumberOfSignificantDigits = 3
+        Me.dui_burden_overlap.DisplayedDigits = 3
         Me.dui_burden_overlap.PushButtonEnabled = True
         Me.dui_burden_overlap.PushButtonImage = My.Resources.edit_input_box_16x16
         Me.dui_burden_overlap.PushButtonTooltip = ""
@@ -895,11 +895,11 @@ Partial Public Class BreakStepControl
         Me.dui_current_pattern_sb_ratio.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_current_pattern_sb_ratio, "dui_current_pattern_sb_ratio")
         Me.dui_current_pattern_sb_ratio.Name = "dui_current_pattern_sb_ratio"
-        Me.dui_current_pattern_sb_ratio.NumberOfSignificantDigits = 3
+        Me.dui_current_pattern_sb_ratio.DisplayedDigits = 3
         Me.dui_current_pattern_sb_ratio.PushButtonEnabled = True
         Me.dui_current_pattern_sb_ratio.PushButtonImage = Nothing
         Me.dui_current_pattern_sb_ratio.TabStop = False
-        Me.dui_current_pattern_sb_ratio.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.RevertToPreviousValue
+        Me.dui_current_pattern_sb_ratio.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.PreviousValue
         Me.dui_current_pattern_sb_ratio.WidthOfUnitSelector = 56
         resources.ApplyResources(Me.LabelX14, "LabelX14")
         Me.LabelX14.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
@@ -917,7 +917,7 @@ Partial Public Class BreakStepControl
         resources.ApplyResources(Me.dui_spacing, "dui_spacing")
         Me.dui_spacing.MinBaseValue = 0R
         Me.dui_spacing.Name = "dui_spacing"
-        Me.dui_spacing.NumberOfSignificantDigits = 0
+        Me.dui_spacing.DisplayedDigits = 0
         Me.dui_spacing.PushButtonChecked = True
         Me.dui_spacing.PushButtonEnabled = True
         Me.dui_spacing.PushButtonImage = My.Resources.edit_input_box_16x16
@@ -933,7 +933,7 @@ Partial Public Class BreakStepControl
         resources.ApplyResources(Me.dui_burden, "dui_burden")
         Me.dui_burden.MinBaseValue = 0R
         Me.dui_burden.Name = "dui_burden"
-        Me.dui_burden.NumberOfSignificantDigits = 0
+        Me.dui_burden.DisplayedDigits = 0
         Me.dui_burden.PushButtonChecked = True
         Me.dui_burden.PushButtonEnabled = True
         Me.dui_burden.PushButtonImage = My.Resources.edit_input_box_16x16
@@ -963,11 +963,11 @@ Partial Public Class BreakStepControl
         Me.dui_hole_diameter.isZeroDisplayed = False
         resources.ApplyResources(Me.dui_hole_diameter, "dui_hole_diameter")
         Me.dui_hole_diameter.Name = "dui_hole_diameter"
-        Me.dui_hole_diameter.NumberOfSignificantDigits = 3
+        Me.dui_hole_diameter.DisplayedDigits = 3
         Me.dui_hole_diameter.PushButtonEnabled = True
         Me.dui_hole_diameter.PushButtonImage = Nothing
         Me.dui_hole_diameter.ShowRequiredInputHighlight = True
-        Me.dui_hole_diameter.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.RevertToPreviousValue
+        Me.dui_hole_diameter.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.PreviousValue
         Me.dui_hole_diameter.WidthOfUnitSelector = 56
         resources.ApplyResources(Me.LabelX12, "LabelX12")
         Me.LabelX12.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square

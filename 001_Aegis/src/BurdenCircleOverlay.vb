@@ -29,15 +29,15 @@ Public Class BurdenCircleOverlay
             ' The highlight is painted before the circles so their outlines sit on top of the
             ' fill.
             If Not _current_ring.IsNull Then
-                Dim p1 As PointF = ViewportCoordinates.To_Screen(viewport, _current_ring.P1)
-                Dim p2 As PointF = ViewportCoordinates.To_Screen(viewport, _current_ring.P2)
+                Dim p1 As PointF = viewport.Model2DToScreen(_current_ring.P1)
+                Dim p2 As PointF = viewport.Model2DToScreen(_current_ring.P2)
                 DrawActiveHighlight(g, viewport.Scale, p1)
                 DrawActiveHighlight(g, viewport.Scale, p2)
             End If
 
             For Each ln As LineSegmentF In lines
-                Dim start_screen As PointF = ViewportCoordinates.To_Screen(viewport, ln.P1)
-                Dim end_screen As PointF = ViewportCoordinates.To_Screen(viewport, ln.P2)
+                Dim start_screen As PointF = viewport.Model2DToScreen(ln.P1)
+                Dim end_screen As PointF = viewport.Model2DToScreen(ln.P2)
                 DrawCirclesAroundPoint(g, viewport.Scale, start_screen)
                 DrawCirclesAroundPoint(g, viewport.Scale, end_screen)
             Next

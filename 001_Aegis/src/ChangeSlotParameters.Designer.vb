@@ -65,7 +65,7 @@ Partial Class ChangeSlotParameters
         '
         'PrintButton
         '
-        Me.PrintButton.Image = Global.Aegis.My.Resources.Libraries.Common.Resources.print_32x32
+        Me.PrintButton.Image = Global.Aegis.My.Resources.print_32x32
         Me.PrintButton.Name = "PrintButton"
         Me.PrintButton.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.PrintPreviewMenuItem, Me.CopyToClipboardMenuItem})
         resources.ApplyResources(Me.PrintButton, "PrintButton")

@@ -136,10 +136,6 @@ Public Class ChargeGridSettings
         ' every value unchanged.
         Dim source = TryCast(settings, ChargeGridSettings)
 
-        ' In development builds this returns before copying anything, so Clone there yields a
-        ' fresh instance with default settings.
-        If Common.Core.isDevelopment Then Exit Sub
-
         If source IsNot Nothing Then
             Units = source.Units
             DisplayMode = source.DisplayMode

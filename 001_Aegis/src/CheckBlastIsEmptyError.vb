@@ -14,7 +14,7 @@ Friend Module CheckBlastIsEmptyError
                 CustomMessageBox.CloseButton()
             }
             ' The message offers only a Close button, so the user cannot choose to continue.
-            CustomMessageBox.Show(frm, frm.Text, My.Resources.UI_Strings.str_TheSelectedBlastDoesNotContainAnyChargesEmptyBlastOperationCanNotBeExecutedOnThisBlast, MessageType.Information, btns, CustomMessageBox.CloseFunction(), Nothing, Nothing, False, FormStartPosition.CenterParent)
+            CustomMessageBox.Show(frm, frm.Text, My.Resources.UI_Strings.str_TheSelectedBlastDoesNotContainAnyChargesEmptyBlastOperationCanNotBeExecutedOnThisBlast, MessageType.Info, btns, CustomMessageBox.CloseFunction(), Nothing, Nothing, False, FormStartPosition.CenterParent)
             ' The calling form is closed after the message, so callers should not carry on with
             ' the operation.
             frm.Close()

@@ -64,7 +64,7 @@ Partial Class CheckoutResultsStep
         Me.progress_analyzer.AnimationSpeed = 500
         Me.progress_analyzer.BackColor = System.Drawing.Color.Transparent
         Me.progress_analyzer.ForeColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
-        Me.progress_analyzer.ImageSize = calmeZo.UI.Controls.Modules.ImageSize.Large
+        Me.progress_analyzer.ImageSize = calmeZo.UI.Controls.Modules.ImageSize.Px20
         Me.progress_analyzer.InnerColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
         Me.progress_analyzer.InnerMargin = 0
         Me.progress_analyzer.InnerWidth = 0
@@ -77,7 +77,7 @@ Partial Class CheckoutResultsStep
         Me.progress_analyzer.ProgressWidth = 2
         Me.progress_analyzer.SecondaryFont = New System.Drawing.Font("Segoe UI Light", 36.0!)
         Me.progress_analyzer.StartAngle = 270
-        Me.progress_analyzer.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.Standby
+        Me.progress_analyzer.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.InProgress
         Me.progress_analyzer.Style = System.Windows.Forms.ProgressBarStyle.Marquee
         Me.progress_analyzer.SubscriptColor = System.Drawing.Color.FromArgb(CType(CType(166, Byte), Integer), CType(CType(166, Byte), Integer), CType(CType(166, Byte), Integer))
         Me.progress_analyzer.SubscriptMargin = New System.Windows.Forms.Padding(10, -35, 0, 0)
@@ -95,7 +95,7 @@ Partial Class CheckoutResultsStep
         Me.progress_designer.AnimationSpeed = 500
         Me.progress_designer.BackColor = System.Drawing.Color.Transparent
         Me.progress_designer.ForeColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
-        Me.progress_designer.ImageSize = calmeZo.UI.Controls.Modules.ImageSize.Large
+        Me.progress_designer.ImageSize = calmeZo.UI.Controls.Modules.ImageSize.Px20
         Me.progress_designer.InnerColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
         Me.progress_designer.InnerMargin = 0
         Me.progress_designer.InnerWidth = 0
@@ -108,7 +108,7 @@ Partial Class CheckoutResultsStep
         Me.progress_designer.ProgressWidth = 2
         Me.progress_designer.SecondaryFont = New System.Drawing.Font("Segoe UI Light", 36.0!)
         Me.progress_designer.StartAngle = 270
-        Me.progress_designer.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.Standby
+        Me.progress_designer.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.InProgress
         Me.progress_designer.Style = System.Windows.Forms.ProgressBarStyle.Marquee
         Me.progress_designer.SubscriptColor = System.Drawing.Color.FromArgb(CType(CType(166, Byte), Integer), CType(CType(166, Byte), Integer), CType(CType(166, Byte), Integer))
         Me.progress_designer.SubscriptMargin = New System.Windows.Forms.Padding(10, -35, 0, 0)

@@ -50,14 +50,14 @@ Public Class CheckoutResultsStep
     End Sub
     Private Sub ShowLabels(Optional show_progress As Boolean = True)
         lbl_designer_retry.Visible = False
-        progress_designer.Status = CircularProgressBarStatus.Standby
+        progress_designer.Status = CircularProgressBarStatus.InProgress
         progress_designer.Visible = show_progress
     End Sub
     Private Sub SetControlAsProcessing(Optional show_progress As Boolean = True, Optional hide_all As Boolean = False)
         lbl_analyzer_retry.Visible = False
         ' When the Analyzer is not maintained, visibility falls back to hide_all.
         lbl_analyzer.Visible = If(AegisLicenseManager.ClientServerLicenseManager.ModulesToMaintain.HasFlag(AegisLicenseModules.Analyzer), True, hide_all)
-        progress_analyzer.Status = CircularProgressBarStatus.Standby
+        progress_analyzer.Status = CircularProgressBarStatus.InProgress
         progress_analyzer.Visible = If(AegisLicenseManager.ClientServerLicenseManager.ModulesToMaintain.HasFlag(AegisLicenseModules.Analyzer) AndAlso show_progress, True, hide_all)
     End Sub
     Public Async Function CheckoutLicenses() As Task
@@ -67,20 +67,20 @@ Public Class CheckoutResultsStep
 
         ' Only modules that are maintained and not yet available are requested. Modules already
         ' held keep their default value.
-        If AegisLicenseManager.ClientServerLicenseManager.ModulesToMaintain.HasFlag(AegisLicenseModules.Designer) AndAlso Not Await LicensingService.Client.IsDesignerAvailable() Then
-            license_type_to_check_out.DesignerModule = DesignerModule.Standard
+        If AegisLicenseManager.ClientServerLicenseManager.ModulesToMaintain.HasFlag(AegisLicenseModules.Designer) AndAlso Not Await LicensingService.Client.HasAnalyzerOrDesignerOnlyLicenseAsync() Then
+            license_type_to_check_out.DesignerModule = DesignerModule.DesignerModule
         End If
-        If AegisLicenseManager.ClientServerLicenseManager.ModulesToMaintain.HasFlag(AegisLicenseModules.Analyzer) AndAlso Not Await LicensingService.Client.IsAnalyzerAvailable() Then
-            license_type_to_check_out.AnalyzerModule = AnalyzerModule.Standard
+        If AegisLicenseManager.ClientServerLicenseManager.ModulesToMaintain.HasFlag(AegisLicenseModules.Analyzer) AndAlso Not Await LicensingService.Client.IsAnalyzerAvailableAsync() Then
+            license_type_to_check_out.AnalyzerModule = AnalyzerModule.AnalyzerModule
         End If
 
         Logger.Debug("Attempting to check out modules - modules: {Modules}", license_type_to_check_out)
         ' With nothing to borrow, a refresh is done instead of a checkout.
-        If license_type_to_check_out.DesignerModule = DesignerModule.Standard OrElse license_type_to_check_out.AnalyzerModule = AnalyzerModule.Standard Then
-            Await LicensingService.Client.CheckOutModulesAsync(license_type_to_check_out)
+        If license_type_to_check_out.DesignerModule = DesignerModule.DesignerModule OrElse license_type_to_check_out.AnalyzerModule = AnalyzerModule.AnalyzerModule Then
+            Await LicensingService.Client.CheckOutAsync(license_type_to_check_out)
         Else
             Logger.Debug("Refreshing Licenses")
-            Await LicensingService.Client.RefreshLicensesAsync()
+            Await LicensingService.Client.ProcessCertificatesAsync()
         End If
 
         ' Flags of the maintained modules still missing or expired after the attempt. Zero means
@@ -92,11 +92,11 @@ Public Class CheckoutResultsStep
         ' missing.
         If license_checkout_result.HasFlag(AegisLicenseModules.Designer) Then
             lbl_designer_retry.Visible = True
-            progress_designer.Status = CircularProgressBarStatus.Failure
+            progress_designer.Status = CircularProgressBarStatus.Fail
             Logger.Debug("Designer can't be checked out")
             If license_checkout_result.HasFlag(AegisLicenseModules.Analyzer) Then
                 Logger.Debug("Analyzer can't be checked out")
-                progress_analyzer.Status = CircularProgressBarStatus.Failure
+                progress_analyzer.Status = CircularProgressBarStatus.Fail
             End If
             error_text_to_show = My.Resources.UI_Strings.str_AegisWasUnableToBorrowADesignerLicenseFromTheServerPleaseCheckThatTheServerHasLicensesAvailableThenClickRetryToTryAgain
             RaiseEvent DisplayErrorTextRequest(Me, New SimpleMessageEventArgs(
@@ -105,16 +105,16 @@ Public Class CheckoutResultsStep
         ElseIf license_checkout_result <> 0 AndAlso license_checkout_result.HasFlag(AegisLicenseModules.Analyzer) Then
             Logger.Debug("Analyzer can't be checked out")
             lbl_analyzer_retry.Visible = True
-            progress_analyzer.Status = CircularProgressBarStatus.Failure
+            progress_analyzer.Status = CircularProgressBarStatus.Fail
             error_text_to_show = My.Resources.UI_Strings.str_AegisCouldNotBorrowAValidAnalyzerLicensePleaseClickRetryIfYouWouldLikeToTryAgainOrFinishIfYouWouldLikeToProceedWithJustABasicDesignerLicense
         End If
 
         lbl_designer_retry.Visible = False
-        progress_designer.Status = CircularProgressBarStatus.Completed
+        progress_designer.Status = CircularProgressBarStatus.Success
 
-        ' If this check fails, the Analyzer ring is left at Failure or Standby.
-        If Await LicensingService.Client.IsAnalyzerAvailable() AndAlso AegisLicenseManager.ClientServerLicenseManager.ModulesToMaintain.HasFlag(AegisLicenseModules.Analyzer) Then
-            progress_analyzer.Status = CircularProgressBarStatus.Completed
+        ' If this check fails, the Analyzer ring is left at Fail or InProgress.
+        If Await LicensingService.Client.IsAnalyzerAvailableAsync() AndAlso AegisLicenseManager.ClientServerLicenseManager.ModulesToMaintain.HasFlag(AegisLicenseModules.Analyzer) Then
+            progress_analyzer.Status = CircularProgressBarStatus.Success
         End If
 
         Dim license_checked_out_message_to_send As String = If(String.IsNullOrWhiteSpace(error_text_to_show), String.Empty, $"{error_text_to_show}{Environment.NewLine}{My.Resources.UI_Strings.str_ContactAegisSupport}")
@@ -130,7 +130,7 @@ Public Class CheckoutResultsStep
     ''' Does nothing if the Analyzer has become available in the meantime.
     ''' </summary>
     Private Async Sub lbl_analyzer_retry_Click(sender As Object, e As EventArgs) Handles lbl_analyzer_retry.Click
-        If Not Await LicensingService.Client.IsAnalyzerAvailable() Then
+        If Not Await LicensingService.Client.IsAnalyzerAvailableAsync() Then
             Logger.Debug("Retrying analyzer check out")
             SetControlAsProcessing(True, True)
             Await Me.CheckoutLicenses()
@@ -138,7 +138,7 @@ Public Class CheckoutResultsStep
     End Sub
 
     Private Async Sub lbl_designer_retry_Click(sender As Object, e As EventArgs) Handles lbl_designer_retry.Click
-        If Not Await LicensingService.Client.IsDesignerAvailable() Then
+        If Not Await LicensingService.Client.HasAnalyzerOrDesignerOnlyLicenseAsync() Then
             Logger.Debug("Retrying designer check out")
             Logger.Debug("Missing or expired modules: {Modules}", AegisLicenseManager.ClientServerLicenseManager.GetMissingOrExpiredModules())
             ShowLabels(True)

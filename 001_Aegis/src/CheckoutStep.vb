@@ -54,7 +54,7 @@ Public Class CheckoutStep
         Dim module1 As Modules = CType(cbo_checkout.SelectedEnumValue, Modules)
         ' Saved before the event is raised so handlers read the new module set; any value other
         ' than the combined option becomes the designer alone.
-        AegisLicenseManager.ClientServerLicenseManager.ModulesToMaintain = If(module1 = Modules.DesignerAndAnalyzer, AegisLicenseModules.DesignerAndAnalyzer, AegisLicenseModules.Designer)
+        AegisLicenseManager.ClientServerLicenseManager.ModulesToMaintain = If(module1 = Modules.DesignerAndAnalyzer, AegisLicenseModules.Designer Or AegisLicenseModules.Analyzer, AegisLicenseModules.Designer)
         RaiseEvent LicenseCheckoutRequested(Me, New EventArgs())
     End Sub
 

@@ -27,6 +27,28 @@ Partial Public Class ChildFormSuperClass
 
     Private Shared _log As ILogger
 
+    Public Sub New()
+    End Sub
+
+    ''' <summary>A child form of the program's settings (the export of meshes is made so).</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        _global = globalSettings
+    End Sub
+
+    ''' <summary>The project the program has open.</summary>
+    Protected ReadOnly Property ActiveProject As Project
+        Get
+            Return _global?.ActiveProject
+        End Get
+    End Property
+
+    ''' <summary>The program's database of explosives, rocks, drill rigs and so on.</summary>
+    Protected ReadOnly Property ActiveRepository As UUBase.Data.Core.Files.CompressedFlatFileRepositoryService
+        Get
+            Return _global?.ActiveRepository
+        End Get
+    End Property
+
     'For hideEverything() and showEveryting()
     Private cadmeshVisibleList As List(Of UU_CAD.CADMesh)
     Private ringsetVisibleList As List(Of RingSet)

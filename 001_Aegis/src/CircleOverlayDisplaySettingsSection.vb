@@ -6,6 +6,13 @@ Public Class CircleOverlayDisplaySettingsSection
     Inherits AbstractTreeBasedOptionsSection
 
 
+    ''' <summary>The page of a circle overlay (toe or collar circles), under the caption given.</summary>
+    Public Sub New(global_settings As GlobalSettings, settings As CircleOverlayDisplaySettings, caption As String)
+        MyBase.New(global_settings, settings)
+        If Not String.IsNullOrEmpty(caption) Then node_circles.Text = caption
+        LoadSettings()
+    End Sub
+
     Private Sub LoadSettings()
         LoadFormValues()
         node_circles.Tag = tab_circles

@@ -3,6 +3,14 @@ Imports CalteNor
 
 Partial Public Class DecimalColumnDisplaySettings : Inherits BasicColumnDisplaySettings
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    Public Sub New(identifier As String, displayName As String)
+        MyBase.New(identifier, displayName)
+    End Sub
+
     Public Const PI_DIGITS As String = "Digits"
     Private _digits As Integer
     Public Property Digits As Integer
@@ -60,6 +68,16 @@ Partial Public Class DecimalColumnDisplaySettings : Inherits BasicColumnDisplayS
 End Class
 Partial Public Class DecimalUnitColumnDisplaySettings : Inherits DecimalColumnDisplaySettings
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    ''' <summary>A column whose values are of the unit type given by its index.</summary>
+    Public Sub New(identifier As String, displayName As String, unitTypeIndex As Integer)
+        MyBase.New(identifier, displayName)
+        _unit_type_index = unitTypeIndex
+    End Sub
+
     Public Const PI_UNIT As String = "Unit"
     Private _unit As Integer
     Public Property Unit As Integer
@@ -106,8 +124,8 @@ Partial Public Class DecimalUnitColumnDisplaySettings : Inherits DecimalColumnDi
     End Function
 
     Public Shadows Function Clone() As DecimalUnitColumnDisplaySettings
-        ' Starts as UNDEFINED. Load then copies the unit type index from this instance.
-        Dim item As New DecimalUnitColumnDisplaySettings("", "", ApplicationUtils.UnitType.UNDEFINED)
+        ' Starts with no unit type (index 0). Load then copies the unit type index from this instance.
+        Dim item As New DecimalUnitColumnDisplaySettings("", "", 0)
         item.Load(Me)
         Return item
     End Function

@@ -361,6 +361,12 @@ Public Class GridLineAxisPlane
     Property Plane As Plane3
     Property IsMajorGridline As Boolean
     Property Value As Double
+
+    Public Sub New(plane_ As Plane3, is_major_gridline As Boolean, value As Double)
+        Me.Plane = plane_
+        Me.IsMajorGridline = is_major_gridline
+        Me.Value = value
+    End Sub
 End Class
 ''' <summary>
 ''' The line where a gridline plane meets the viewing plane, before clipping to the view box.
@@ -369,4 +375,10 @@ Public Class GridLineAxisIntersectionLine
     Property Line As Line
     Property IsMajorGridline As Boolean
     Property Value As Double
+
+    Public Sub New(line_ As Line, is_major_gridline As Boolean, value As Double)
+        Me.Line = line_
+        Me.IsMajorGridline = is_major_gridline
+        Me.Value = value
+    End Sub
 End Class

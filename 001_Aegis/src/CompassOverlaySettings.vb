@@ -32,7 +32,7 @@ Public Class CompassOverlaySettings
         Set(value As Boolean)
             If _show <> value Then
                 _show = value
-                OnPropertyChanged(Name.sckpresize)
+                OnPropertyChanged(NameOf(Show))
             End If
         End Set
     End Property
@@ -46,7 +46,7 @@ Public Class CompassOverlaySettings
         Set(value As CompassLocation)
             If value <> _location Then
                 _location = value
-                OnPropertyChanged(Name.edtresize)
+                OnPropertyChanged(NameOf(Location))
             End If
         End Set
     End Property
@@ -62,7 +62,7 @@ Public Class CompassOverlaySettings
             ' nothing. NaN always passes this test and is stored.
             If Not (Math.Abs(_scale - value) < 0.001) Then
                 _scale = value
-                OnPropertyChanged(Name.edtcontrol)
+                OnPropertyChanged(NameOf(Scale))
             End If
         End Set
     End Property
@@ -77,7 +77,7 @@ Public Class CompassOverlaySettings
         Set(value As Color)
             If _color <> value Then
                 _color = value
-                OnPropertyChanged(Name.edtcontrol)
+                OnPropertyChanged(NameOf(Color))
             End If
         End Set
     End Property

@@ -72,7 +72,7 @@ Partial Class ConnectionDiagnosticsStep
         Me.progress_register.AnimationSpeed = 500
         Me.progress_register.BackColor = System.Drawing.Color.Transparent
         Me.progress_register.ForeColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
-        Me.progress_register.ImageSize = calmeZo.UI.Controls.Modules.ImageSize.Tiny
+        Me.progress_register.ImageSize = calmeZo.UI.Controls.Modules.ImageSize.Px16
         Me.progress_register.InnerColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
         Me.progress_register.InnerMargin = 0
         Me.progress_register.InnerWidth = 0
@@ -85,7 +85,7 @@ Partial Class ConnectionDiagnosticsStep
         Me.progress_register.ProgressWidth = 2
         Me.progress_register.SecondaryFont = New System.Drawing.Font("Microsoft Sans Serif", 36.0!)
         Me.progress_register.StartAngle = 270
-        Me.progress_register.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.Idol
+        Me.progress_register.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.InProgress
         Me.progress_register.Style = System.Windows.Forms.ProgressBarStyle.Marquee
         Me.progress_register.SubscriptColor = System.Drawing.Color.FromArgb(CType(CType(166, Byte), Integer), CType(CType(166, Byte), Integer), CType(CType(166, Byte), Integer))
         Me.progress_register.SubscriptMargin = New System.Windows.Forms.Padding(10, -35, 0, 0)
@@ -103,7 +103,7 @@ Partial Class ConnectionDiagnosticsStep
         Me.progress_certificates.AnimationSpeed = 500
         Me.progress_certificates.BackColor = System.Drawing.Color.Transparent
         Me.progress_certificates.ForeColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
-        Me.progress_certificates.ImageSize = calmeZo.UI.Controls.Modules.ImageSize.Tiny
+        Me.progress_certificates.ImageSize = calmeZo.UI.Controls.Modules.ImageSize.Px16
         Me.progress_certificates.InnerColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
         Me.progress_certificates.InnerMargin = 0
         Me.progress_certificates.InnerWidth = 0
@@ -116,7 +116,7 @@ Partial Class ConnectionDiagnosticsStep
         Me.progress_certificates.ProgressWidth = 2
         Me.progress_certificates.SecondaryFont = New System.Drawing.Font("Microsoft Sans Serif", 36.0!)
         Me.progress_certificates.StartAngle = 270
-        Me.progress_certificates.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.Idol
+        Me.progress_certificates.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.InProgress
         Me.progress_certificates.Style = System.Windows.Forms.ProgressBarStyle.Marquee
         Me.progress_certificates.SubscriptColor = System.Drawing.Color.FromArgb(CType(CType(166, Byte), Integer), CType(CType(166, Byte), Integer), CType(CType(166, Byte), Integer))
         Me.progress_certificates.SubscriptMargin = New System.Windows.Forms.Padding(10, -35, 0, 0)
@@ -134,7 +134,7 @@ Partial Class ConnectionDiagnosticsStep
         Me.progress_connect.AnimationSpeed = 500
         Me.progress_connect.BackColor = System.Drawing.Color.Transparent
         Me.progress_connect.ForeColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
-        Me.progress_connect.ImageSize = calmeZo.UI.Controls.Modules.ImageSize.Tiny
+        Me.progress_connect.ImageSize = calmeZo.UI.Controls.Modules.ImageSize.Px16
         Me.progress_connect.InnerColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
         Me.progress_connect.InnerMargin = 0
         Me.progress_connect.InnerWidth = 0
@@ -147,7 +147,7 @@ Partial Class ConnectionDiagnosticsStep
         Me.progress_connect.ProgressWidth = 2
         Me.progress_connect.SecondaryFont = New System.Drawing.Font("Microsoft Sans Serif", 36.0!)
         Me.progress_connect.StartAngle = 270
-        Me.progress_connect.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.Idol
+        Me.progress_connect.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.InProgress
         Me.progress_connect.Style = System.Windows.Forms.ProgressBarStyle.Marquee
         Me.progress_connect.SubscriptColor = System.Drawing.Color.FromArgb(CType(CType(166, Byte), Integer), CType(CType(166, Byte), Integer), CType(CType(166, Byte), Integer))
         Me.progress_connect.SubscriptMargin = New System.Windows.Forms.Padding(10, -35, 0, 0)

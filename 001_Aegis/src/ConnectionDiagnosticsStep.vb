@@ -55,13 +55,13 @@ Public Class ConnectionDiagnosticsStep
     Private Sub ResetErrorStatus()
         SetConnectText(True, False)
 
-        progress_certificates.Status = CircularProgressBarStatus.Active
+        progress_certificates.Status = CircularProgressBarStatus.Success
         progress_certificates.Visible = True
 
-        progress_connect.Status = CircularProgressBarStatus.Active
+        progress_connect.Status = CircularProgressBarStatus.Success
         progress_connect.Visible = True
 
-        progress_register.Status = CircularProgressBarStatus.Active
+        progress_register.Status = CircularProgressBarStatus.Success
         progress_register.Visible = True
     End Sub
 
@@ -76,8 +76,8 @@ Public Class ConnectionDiagnosticsStep
         lbl_retry_connection.Visible = False
 
         progress_connect.Visible = True
-        ' Idol is set while a stage is running, Active marks it passed, and Error marks it failed.
-        progress_connect.Status = CircularProgressBarStatus.Idol
+        ' InProgress is set while a stage is running, Success marks it passed, and Fail marks it failed.
+        progress_connect.Status = CircularProgressBarStatus.InProgress
 
         SetCertificatesText(True, False, False)
     End Sub
@@ -89,7 +89,7 @@ Public Class ConnectionDiagnosticsStep
         lbl_fix_certificates.Visible = False
 
         progress_certificates.Visible = showProgress
-        progress_certificates.Status = CircularProgressBarStatus.Idol
+        progress_certificates.Status = CircularProgressBarStatus.InProgress
 
         ResetRegisterText(True, False, False)
     End Sub
@@ -100,7 +100,7 @@ Public Class ConnectionDiagnosticsStep
         lbl_registered_with_server.Text = If(processing, My.Resources.UI_Strings.str_CheckingRegistrationStatus, My.Resources.UI_Strings.str_RegisteredWithServer)
         lbl_retry_registration.Visible = False
 
-        progress_register.Status = CircularProgressBarStatus.Idol
+        progress_register.Status = CircularProgressBarStatus.InProgress
         progress_register.Visible = showProgress
     End Sub
 
@@ -114,14 +114,14 @@ Public Class ConnectionDiagnosticsStep
 
         If String.IsNullOrWhiteSpace(value) Then
             lbl_retry_connection.Visible = False
-            progress_connect.Status = CircularProgressBarStatus.Active
+            progress_connect.Status = CircularProgressBarStatus.Success
             SetCertificatesText(True, True, True)
         Else
             RaiseEvent DisplayErrorTextRequest(Me, New Licensing.EventArguments.SimpleMessageEventArgs(value))
 
             ' The retry link is shown only when retry is False.
             lbl_retry_connection.Visible = Not retry
-            progress_connect.Status = CircularProgressBarStatus.Error
+            progress_connect.Status = CircularProgressBarStatus.Fail
         End If
 
         lbl_connected_to_server.Visible = True
@@ -138,10 +138,10 @@ Public Class ConnectionDiagnosticsStep
             RaiseEvent DisplayErrorTextRequest(Me, New Licensing.EventArguments.SimpleMessageEventArgs(value))
 
             lbl_fix_certificates.Visible = Not retry
-            progress_certificates.Status = CircularProgressBarStatus.Error
+            progress_certificates.Status = CircularProgressBarStatus.Fail
         Else
             lbl_fix_certificates.Visible = False
-            progress_certificates.Status = CircularProgressBarStatus.Active
+            progress_certificates.Status = CircularProgressBarStatus.Success
             ResetRegisterText(True, True, True)
         End If
 
@@ -158,10 +158,10 @@ Public Class ConnectionDiagnosticsStep
             RaiseEvent DisplayErrorTextRequest(Me, New Licensing.EventArguments.SimpleMessageEventArgs(value))
 
             lbl_retry_registration.Visible = Not retry
-            progress_register.Status = CircularProgressBarStatus.Error
+            progress_register.Status = CircularProgressBarStatus.Fail
         Else
             lbl_retry_registration.Visible = False
-            progress_register.Status = CircularProgressBarStatus.Active
+            progress_register.Status = CircularProgressBarStatus.Success
         End If
 
         lbl_registered_with_server.Visible = True
@@ -191,9 +191,9 @@ Public Class ConnectionDiagnosticsStep
         ' ConnectToServerAsync falls back to these Settings values when _healthCheck is Nothing.
         If host IsNot Nothing Then
             _healthCheck = host
-            Settings.Instance.LicensingIp = _healthCheck.LicensingIp
-            Settings.Instance.LicensingUrl = _healthCheck.LicensingUrl
-            Settings.Instance.ApiPort = _healthCheck.PortNumber
+            calmeZo.Licensing.Common.Base.Settings.Instance.LicensingIp = _healthCheck.LicensingIp
+            calmeZo.Licensing.Common.Base.Settings.Instance.LicensingUrl = _healthCheck.LicensingUrl
+            calmeZo.Licensing.Common.Base.Settings.Instance.ApiPort = _healthCheck.PortNumber
         End If
 
         SetConnectText(True, True)
@@ -214,13 +214,13 @@ Public Class ConnectionDiagnosticsStep
     ''' </summary>
     Private Async Function CheckForHostUpdatesAsync() As Task(Of Boolean)
         Log.Debug("")
-        progress_connect.Status = CircularProgressBarStatus.Idol
+        progress_connect.Status = CircularProgressBarStatus.InProgress
         SetConnectText(True, True)
 
-        Dim healthCheck = Await LicensingService.Client.GetWebServerConfigurationAsync()
+        Dim healthCheck = Await LicensingService.Client.GetHealthCheckAsync()
 
         Dim serverStatus = Await LicensingService.Client.CheckWebServerStatusAsync()
-        If serverStatus <> WebServerStatus.AllOK Then
+        If serverStatus <> WebServerStatus.Online Then
             Log.Debug("")
             ' Retry is True here, which keeps the retry link hidden, because a False result makes
             ' Connect run the full stages straight away.
@@ -229,7 +229,7 @@ Public Class ConnectionDiagnosticsStep
         End If
 
         DisplayHostError("", False)
-        progress_certificates.Status = CircularProgressBarStatus.Idol
+        progress_certificates.Status = CircularProgressBarStatus.InProgress
 
         Dim signingCertificate = X509CertificateService.GetCertificateFromStoreByThumbprint(X509CertificateService.CertificateFromString(healthCheck.SigningCertificate).Thumbprint)
         Dim activationCertificate = X509CertificateService.GetCertificateFromStoreByThumbprint(X509CertificateService.CertificateFromString(healthCheck.ActivationCertificate).Thumbprint)
@@ -241,9 +241,9 @@ Public Class ConnectionDiagnosticsStep
         End If
 
         DisplayCertificateError("", False)
-        progress_register.Status = CircularProgressBarStatus.Idol
+        progress_register.Status = CircularProgressBarStatus.InProgress
 
-        Dim status = Await LicensingService.Client.CheckRegistrationStatusAsync()
+        Dim status = Await LicensingService.Client.CheckRegistrationAsync()
         If status <> RegistrationStatus.Registered Then
             Log.Debug("")
             DisplayRegistrationError(String.Format(My.Resources.UI_Strings.str_AegisWasUnableToRegisterWithTheServerPleaseGoBackAndTryAgain, _hostServerErrorText), True)
@@ -257,7 +257,7 @@ Public Class ConnectionDiagnosticsStep
 
     Private Async Function ConnectToServerAsync() As Task(Of Boolean)
         Log.Debug("Connecting to server...")
-        progress_connect.Status = CircularProgressBarStatus.Idol
+        progress_connect.Status = CircularProgressBarStatus.InProgress
 
         Dim address As String = String.Empty
         Try
@@ -275,11 +275,11 @@ Public Class ConnectionDiagnosticsStep
                     address = _healthCheck.LicensingUrl
                     Await Dns.GetHostEntryAsync(address)
                 End If
-            ElseIf Not String.IsNullOrEmpty(Settings.Instance.LicensingIp) Then
-                address = Settings.Instance.LicensingIp
+            ElseIf Not String.IsNullOrEmpty(calmeZo.Licensing.Common.Base.Settings.Instance.LicensingIp) Then
+                address = calmeZo.Licensing.Common.Base.Settings.Instance.LicensingIp
                 Await Task.Run(Sub() ping.Send(IPAddress.Parse(address)))
             Else
-                address = Settings.Instance.LicensingUrl
+                address = calmeZo.Licensing.Common.Base.Settings.Instance.LicensingUrl
                 Await Dns.GetHostEntryAsync(address)
             End If
         Catch ex As Exception
@@ -293,19 +293,19 @@ Public Class ConnectionDiagnosticsStep
         End Try
 
         If _healthCheck IsNot Nothing Then
-            Settings.Instance.LicensingIp = _healthCheck.LicensingIp
-            Settings.Instance.LicensingUrl = _healthCheck.LicensingUrl
+            calmeZo.Licensing.Common.Base.Settings.Instance.LicensingIp = _healthCheck.LicensingIp
+            calmeZo.Licensing.Common.Base.Settings.Instance.LicensingUrl = _healthCheck.LicensingUrl
             If _healthCheck IsNot Nothing Then
-                Settings.Instance.ApiPort = _healthCheck.PortNumber
+                calmeZo.Licensing.Common.Base.Settings.Instance.ApiPort = _healthCheck.PortNumber
             End If
         End If
 
         ' The configuration from the server replaces any host passed in, and the certificate stage
         ' reads its certificates from this value.
-        _healthCheck = Await LicensingService.Client.GetWebServerConfigurationAsync()
+        _healthCheck = Await LicensingService.Client.GetHealthCheckAsync()
 
         Dim serverStatus = Await LicensingService.Client.CheckWebServerStatusAsync()
-        If serverStatus <> WebServerStatus.AllOK Then
+        If serverStatus <> WebServerStatus.Online Then
             Log.Debug("Could not find the host server")
 
             Dim message = String.Format(My.Resources.UI_Strings.str_TheServerIsOfflinePleaseCheckToMakeSureItSTurnedOnAndBothItAndYourMachineAreConnectedToTheNetworkAndThenTryAgain0, _hostServerErrorText)
@@ -322,13 +322,13 @@ Public Class ConnectionDiagnosticsStep
 
     Private Async Function CheckCertificatesAsync() As Task(Of Boolean)
         Log.Debug("Checking installed certificates")
-        progress_certificates.Status = CircularProgressBarStatus.Idol
+        progress_certificates.Status = CircularProgressBarStatus.InProgress
 
-        LicensingService.Client.InstallMasterCertificate()
+        X509CertificateService.InstallMasterCertificate()
 
         ' The thumbprint lookups below dereference _healthCheck, so it must be loaded first.
         If _healthCheck Is Nothing Then
-            _healthCheck = Await LicensingService.Client.GetWebServerConfigurationAsync()
+            _healthCheck = Await LicensingService.Client.GetHealthCheckAsync()
         End If
 
         LicensingService.Client.InstallServerCertificatesAsync(_healthCheck)
@@ -365,26 +365,26 @@ Public Class ConnectionDiagnosticsStep
 
     Private Async Function CheckRegistrationAsync() As Task(Of Boolean)
         Log.Debug("Registering the client")
-        progress_register.Status = CircularProgressBarStatus.Idol
+        progress_register.Status = CircularProgressBarStatus.InProgress
 
-        Dim status = Await LicensingService.Client.CheckRegistrationStatusAsync()
+        Dim status = Await LicensingService.Client.CheckRegistrationAsync()
         ' Banned, Duplicate and any other status fall through with no call, so the re-check below
         ' reports them.
         Select Case status
             Case RegistrationStatus.Registered
 
             Case RegistrationStatus.NotRegistered
-                Await LicensingService.Client.RegisterClientAsync()
+                Await LicensingService.Client.UpdateLicenseInformationAsync()
 
             ' These states are cleared by unregistering before registering again.
-            Case RegistrationStatus.PendingApproval, RegistrationStatus.Expired
+            Case RegistrationStatus.Invalid, RegistrationStatus.RegistrationExpired
                 Await LicensingService.Client.UnregisterClientAsync()
-                Await LicensingService.Client.RegisterClientAsync()
+                Await LicensingService.Client.UpdateLicenseInformationAsync()
         End Select
 
         ' The status is read again after any register call so that the outcome shown is the
         ' server's current state.
-        status = Await LicensingService.Client.CheckRegistrationStatusAsync()
+        status = Await LicensingService.Client.CheckRegistrationAsync()
 
         If status = RegistrationStatus.Banned Then
             Log.Debug("")
@@ -392,7 +392,7 @@ Public Class ConnectionDiagnosticsStep
             Return False
         End If
 
-        If status = RegistrationStatus.Duplicate Then
+        If status = RegistrationStatus.RegistrationMatchesDifferentServer Then
             Log.Debug("")
             DisplayRegistrationError(String.Format(My.Resources.UI_Strings.str_PleaseAskYourNetworkAdministratorToPleaseDeleteComputerFromTheServerAndTryRegisteringAgain0, _hostServerErrorText), False)
             Return False

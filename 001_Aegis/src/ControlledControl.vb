@@ -22,6 +22,6 @@ Public Class ControlledControl
     ''' Subclasses assign the controller. BaseController exposes it read-only and returns Nothing
     ''' until one is set.
     ''' </summary>
-    Protected WithEvents _controller As AbstractBaseController
+    Protected Overridable Property _controller As AbstractBaseController
 
 End Class

@@ -121,7 +121,7 @@ Public Class CopyRingPlaneTreeControl
     End Sub
 
     <MethodImpl(MethodImplOptions.NoInlining)>
-    Private Sub CopyRingTreeControl_StopeRingSelectionChanged(ByVal sender As Object, ByVal args As StopeRingTreeControlEventArgs) Handles Me.StopeRingSelectionChanged
+    Private Sub CopyRingTreeControl_StopeRingSelectionChanged(ByVal sender As Object, ByVal args As StopeRingTreeControlEventArgs) Handles Me.SelectedItemsChanged
         ' Clear the previous previews first, so that only the current selection stays in the
         ' target stope.
         DeSelectRings()

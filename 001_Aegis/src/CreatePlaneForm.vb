@@ -6,6 +6,13 @@ Public Class CreatePlaneForm
 
     Public ReadOnly Property PlaneName As String
 
+    ''' <summary>The dialog opens with the name and colour proposed for the new plane.</summary>
+    Public Sub New(plane_name As String, plane_color As Color)
+        InitializeComponent()
+        Me.tb_planeName.Text = plane_name
+        Me.cp_planeColor.SelectedColor = plane_color
+    End Sub
+
 
     Protected Overrides Sub OnClosing(e As System.ComponentModel.CancelEventArgs)
         MyBase.OnClosing(e)

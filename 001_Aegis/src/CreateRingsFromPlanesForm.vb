@@ -237,6 +237,6 @@ Public Class CreateRingsFromPlanesForm
     End Sub
 
     Private Sub help_btn_Click(sender As Object, e As EventArgs)
-        Aegis.AegisHelp.ShowHelpTopicByID(Aegis.TopicIds.HelpTopicIds.IDH_TOPIC_CREATE_RINGS_FROM_PLANES_WINDOW)
+        Aegis.AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_CREATE_RINGS_FROM_PLANES_WINDOW)
     End Sub
 End Class

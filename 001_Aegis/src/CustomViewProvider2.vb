@@ -11,6 +11,13 @@ Public Class CustomViewProvider2
 	Private _views As Dictionary(Of String, String)
 	Private _comboBox As ComboBoxItem
 	Public Event ItemSelected As ItemSelectedEventHandler
+	''' <summary>Keeps the views in the folder given and lists them in the combo box, whose pick is reported.</summary>
+	Public Sub New(storageFolder As String, comboBox As ComboBoxItem)
+		Me.StorageFolder = storageFolder
+		_comboBox = comboBox
+		_views = New Dictionary(Of String, String)()
+		AddHandler _comboBox.SelectedIndexChanged, AddressOf OnItemSelected
+	End Sub
 	Protected Sub OnItemSelected(sender As Object, e As EventArgs)
 		Dim comboItem = TryCast(_comboBox.SelectedItem, ComboItem)
 		' The combo item's Tag holds the stored view value, so subscribers receive that value

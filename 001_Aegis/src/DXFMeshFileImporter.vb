@@ -13,6 +13,11 @@ Public Class DXFMeshFileImporter
 
     Private fileName As String
 
+    Public Sub New(filePath As String, fileUnits As Length.Unit)
+        MyBase.New(filePath, fileUnits)
+        fileName = filePath
+    End Sub
+
     ''' <summary>
     ''' Runs when the BG thread starts.
     ''' </summary>

@@ -10,6 +10,13 @@ Public Class DatamineMeshFileImporter
     Private _stlFileName As String
     Private _dtmPath As String
 
+    ''' <summary>An importer of a Datamine wireframe: its triangle file and its point file.</summary>
+    Public Sub New(triangleFile As String, pointFile As String, fileUnits As UUBase.Common.Math.Units.Length.Unit)
+        MyBase.New(pointFile, fileUnits)
+        _dtmPath = triangleFile
+        _stlFileName = pointFile
+    End Sub
+
     ''' <summary>
     ''' Runs when the BG thread starts.
     ''' </summary>

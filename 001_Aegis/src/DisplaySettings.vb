@@ -67,6 +67,22 @@ End Class
 Public Class PivotPointDisplaySettings
     Implements IBindableObject
 
+    ''' <summary>
+    ''' Settings with pivot points hidden and no name formats.
+    ''' </summary>
+    Public Sub New()
+        Me.New(False)
+    End Sub
+
+    ''' <summary>
+    ''' Settings with pivot points shown or hidden, numeric automatic names and no name formats.
+    ''' </summary>
+    Public Sub New(showPivotPoints As Boolean)
+        vShowPivotPoints = showPivotPoints
+        vnametextformats = New List(Of PivotNameFormatSettings)
+        NameTextFormatCollection = New UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of PivotNameFormatSettings)
+    End Sub
+
 
     'Enumerate
     Public Enum PivotNameSequence

@@ -1,10 +1,12 @@
 Public Class DongleDisableAegisEventArgs
     Inherits EventArgs
 
-    ''' <summary>
-    ''' Both flags default to False unless the raiser sets them.
-    ''' </summary>
     Public Property SaveProject As Boolean
     Public Property IsDifferentDongle As Boolean
+
+    Public Sub New(saveProject As Boolean, isDifferentDongle As Boolean)
+        Me.SaveProject = saveProject
+        Me.IsDifferentDongle = isDifferentDongle
+    End Sub
 
 End Class

@@ -86,7 +86,7 @@ Partial Class DongleLicenseIssueForm
         Me.ReflectionImage1.BackgroundStyle.BorderTopWidth = 1
         Me.ReflectionImage1.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
         Me.ReflectionImage1.BackgroundStyle.TextAlignment = DevComponents.DotNetBar.eStyleTextAlignment.Center
-        Me.ReflectionImage1.Image = My.Resources.Icons.usb_flash_drive_key
+        Me.ReflectionImage1.Image = My.Resources.Resources.usb_flash_drive_key
         Me.ReflectionImage1.Name = "ReflectionImage1"
         Me.SuperTooltip1.SetSuperTooltip(Me.ReflectionImage1, CType(resources.GetObject("ReflectionImage1.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
         '
@@ -95,17 +95,17 @@ Partial Class DongleLicenseIssueForm
         resources.ApplyResources(Me.ApplyUpdateMainButton, "ApplyUpdateMainButton")
         Me.ApplyUpdateMainButton.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
         Me.ApplyUpdateMainButton.ColorTable = DevComponents.DotNetBar.eButtonColor.BlueOrb
-        Me.ApplyUpdateMainButton.Image = My.Resources.Icons.key_apply_32x32
+        Me.ApplyUpdateMainButton.Image = My.Resources.Resources.key_apply_32x32
         Me.ApplyUpdateMainButton.Name = "ApplyUpdateMainButton"
         Me.ApplyUpdateMainButton.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
         Me.ApplyUpdateMainButton.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ApplyUpdateFromFileButton, Me.ApplyUpdateFromClipboardButton})
-        Me.SuperTooltip1.SetSuperTooltip(Me.ApplyUpdateMainButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ApplyUpdateMainButton.SuperTooltip"), resources.GetString("ApplyUpdateMainButton.SuperTooltip1"), resources.GetString("ApplyUpdateMainButton.SuperTooltip2"), My.Resources.Icons.key_apply_32x32, CType(resources.GetObject("ApplyUpdateMainButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ApplyUpdateMainButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ApplyUpdateMainButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ApplyUpdateMainButton.SuperTooltip"), resources.GetString("ApplyUpdateMainButton.SuperTooltip1"), resources.GetString("ApplyUpdateMainButton.SuperTooltip2"), My.Resources.Resources.key_apply_32x32, CType(resources.GetObject("ApplyUpdateMainButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ApplyUpdateMainButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'ApplyUpdateFromFileButton
         '
         resources.ApplyResources(Me.ApplyUpdateFromFileButton, "ApplyUpdateFromFileButton")
         Me.ApplyUpdateFromFileButton.GlobalItem = False
-        Me.ApplyUpdateFromFileButton.Image = My.Resources.Icons.document_key_16x16
+        Me.ApplyUpdateFromFileButton.Image = My.Resources.Resources.document_key_16x16
         Me.ApplyUpdateFromFileButton.Name = "ApplyUpdateFromFileButton"
         Me.SuperTooltip1.SetSuperTooltip(Me.ApplyUpdateFromFileButton, CType(resources.GetObject("ApplyUpdateFromFileButton.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
         '
@@ -113,7 +113,7 @@ Partial Class DongleLicenseIssueForm
         '
         resources.ApplyResources(Me.ApplyUpdateFromClipboardButton, "ApplyUpdateFromClipboardButton")
         Me.ApplyUpdateFromClipboardButton.GlobalItem = False
-        Me.ApplyUpdateFromClipboardButton.Image = My.Resources.Icons.clipboard_key_16x16
+        Me.ApplyUpdateFromClipboardButton.Image = My.Resources.Resources.clipboard_key_16x16
         Me.ApplyUpdateFromClipboardButton.Name = "ApplyUpdateFromClipboardButton"
         Me.SuperTooltip1.SetSuperTooltip(Me.ApplyUpdateFromClipboardButton, CType(resources.GetObject("ApplyUpdateFromClipboardButton.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
         '
@@ -122,30 +122,30 @@ Partial Class DongleLicenseIssueForm
         resources.ApplyResources(Me.RequestUpdateButton, "RequestUpdateButton")
         Me.RequestUpdateButton.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
         Me.RequestUpdateButton.ColorTable = DevComponents.DotNetBar.eButtonColor.BlueOrb
-        Me.RequestUpdateButton.Image = My.Resources.Icons.mail_key_32x32
+        Me.RequestUpdateButton.Image = My.Resources.Resources.mail_key_32x32
         Me.RequestUpdateButton.Name = "RequestUpdateButton"
         Me.RequestUpdateButton.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
         Me.RequestUpdateButton.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.RequestByEmailButton, Me.RequestToClipboardButton, Me.RequestToFileButton})
-        Me.SuperTooltip1.SetSuperTooltip(Me.RequestUpdateButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("RequestUpdateButton.SuperTooltip"), resources.GetString("RequestUpdateButton.SuperTooltip1"), resources.GetString("RequestUpdateButton.SuperTooltip2"), My.Resources.Icons.mail_key_64x64, CType(resources.GetObject("RequestUpdateButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("RequestUpdateButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.RequestUpdateButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("RequestUpdateButton.SuperTooltip"), resources.GetString("RequestUpdateButton.SuperTooltip1"), resources.GetString("RequestUpdateButton.SuperTooltip2"), My.Resources.Resources.mail_key_64x64, CType(resources.GetObject("RequestUpdateButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("RequestUpdateButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'RequestByEmailButton
         '
         resources.ApplyResources(Me.RequestByEmailButton, "RequestByEmailButton")
-        Me.RequestByEmailButton.Image = My.Resources.Icons.mail_key_16x16
+        Me.RequestByEmailButton.Image = My.Resources.Resources.mail_key_16x16
         Me.RequestByEmailButton.Name = "RequestByEmailButton"
         Me.SuperTooltip1.SetSuperTooltip(Me.RequestByEmailButton, CType(resources.GetObject("RequestByEmailButton.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
         '
         'RequestToClipboardButton
         '
         resources.ApplyResources(Me.RequestToClipboardButton, "RequestToClipboardButton")
-        Me.RequestToClipboardButton.Image = My.Resources.Icons.clipboard_key_16x16
+        Me.RequestToClipboardButton.Image = My.Resources.Resources.clipboard_key_16x16
         Me.RequestToClipboardButton.Name = "RequestToClipboardButton"
         Me.SuperTooltip1.SetSuperTooltip(Me.RequestToClipboardButton, CType(resources.GetObject("RequestToClipboardButton.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
         '
         'RequestToFileButton
         '
         resources.ApplyResources(Me.RequestToFileButton, "RequestToFileButton")
-        Me.RequestToFileButton.Image = My.Resources.Icons.document_key_16x16
+        Me.RequestToFileButton.Image = My.Resources.Resources.document_key_16x16
         Me.RequestToFileButton.Name = "RequestToFileButton"
         Me.SuperTooltip1.SetSuperTooltip(Me.RequestToFileButton, CType(resources.GetObject("RequestToFileButton.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
         '
@@ -163,21 +163,21 @@ Partial Class DongleLicenseIssueForm
         resources.ApplyResources(Me.Close_Button, "Close_Button")
         Me.Close_Button.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
         Me.Close_Button.ColorTable = DevComponents.DotNetBar.eButtonColor.BlueOrb
-        Me.Close_Button.Image = My.Resources.Icons.close_window_32x32
+        Me.Close_Button.Image = My.Resources.Resources.close_window_32x32
         Me.Close_Button.Name = "Close_Button"
         Me.Close_Button.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.Close_Button, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("Close_Button.SuperTooltip"), resources.GetString("Close_Button.SuperTooltip1"), resources.GetString("Close_Button.SuperTooltip2"), My.Resources.Icons.close_window_32x32, CType(resources.GetObject("Close_Button.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("Close_Button.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.Close_Button, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("Close_Button.SuperTooltip"), resources.GetString("Close_Button.SuperTooltip1"), resources.GetString("Close_Button.SuperTooltip2"), My.Resources.Resources.close_window_32x32, CType(resources.GetObject("Close_Button.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("Close_Button.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'SearchForKeyButton
         '
         resources.ApplyResources(Me.SearchForKeyButton, "SearchForKeyButton")
         Me.SearchForKeyButton.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
         Me.SearchForKeyButton.ColorTable = DevComponents.DotNetBar.eButtonColor.BlueOrb
-        Me.SearchForKeyButton.Image = My.Resources.Icons.usb_flash_drive_update
+        Me.SearchForKeyButton.Image = My.Resources.Resources.usb_flash_drive_update
         Me.SearchForKeyButton.ImageFixedSize = New System.Drawing.Size(32, 32)
         Me.SearchForKeyButton.Name = "SearchForKeyButton"
         Me.SearchForKeyButton.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.SearchForKeyButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("SearchForKeyButton.SuperTooltip"), resources.GetString("SearchForKeyButton.SuperTooltip1"), resources.GetString("SearchForKeyButton.SuperTooltip2"), My.Resources.Icons.usb_flash_drive_key, CType(resources.GetObject("SearchForKeyButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("SearchForKeyButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.SearchForKeyButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("SearchForKeyButton.SuperTooltip"), resources.GetString("SearchForKeyButton.SuperTooltip1"), resources.GetString("SearchForKeyButton.SuperTooltip2"), My.Resources.Resources.usb_flash_drive_key, CType(resources.GetObject("SearchForKeyButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("SearchForKeyButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'MessageLabel
         '

@@ -26,9 +26,15 @@ Public Class DongleLicenseIssueForm
         End Get
     End Property
 
+    ''' <summary>The message tells why the dialog is shown.</summary>
+    Public Sub New(message As String)
+        InitializeComponent()
+        MessageLabel.Text = message
+    End Sub
+
 #Region "Form Events"
 
-    Private Sub DongleLicenseIssueForm_Shown(sender As Object, e As EventArgs)
+    Private Sub DongleLicenseIssueForm_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         RaiseEvent FormFinishedLoading(sender, e)
         ' The request button is only enabled on show if a key was already known to be present.
         If CurrentKey IsNot Nothing AndAlso CurrentKey.IsDonglePresent Then
@@ -36,7 +42,7 @@ Public Class DongleLicenseIssueForm
         End If
     End Sub
 
-    Private Sub DongleLicenseIssueForm_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub DongleLicenseIssueForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         'only safe to stop background worker if it is not null
         If KeyChecker IsNot Nothing Then
             'only cancel the worker if it is busy
@@ -128,7 +134,7 @@ Public Class DongleLicenseIssueForm
                 'populate dongle machine specific fields
                 With myDetails
                     .DongleSerialNumber = k.SerialNumber.ToString()
-                    .MachineID = LicenseHelper.RetrieveHardwareID()
+                    .MachineID = calmeZo.Licensing.Common.Services.MachineInformationService.Fingerprint
                     .CheckSum = .CalculateChecksum()
                 End With
                 'now generate a license request for this dongle
@@ -142,7 +148,7 @@ Public Class DongleLicenseIssueForm
 
     Private Sub createLicenseRequestEmail(ByVal licenseText As String)
         Try
-            EmailHelper.GenerateEmail(ProjectConstants.InformationEmailAddress, My.Resources.str_Dongle_Upgrade_Request, licenseText)
+            EmailHelper.GenerateEmail(ProjectConstants.InformationEmailAddress, My.Resources.UI_Strings.str_Dongle_Upgrade_Request, licenseText)
             Me.warningNotificationLabel.Visible = False
         Catch ex As EmailHelperException
             MessageBox.Show(ex.Message, My.Resources.UI_Strings.str_Aegis_Email_Exception)

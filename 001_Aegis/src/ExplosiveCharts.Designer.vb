@@ -41,7 +41,7 @@ Partial Class ExplosiveCharts
         '
         resources.ApplyResources(Me.lbl_warning_energy, "lbl_warning_energy")
         Me.lbl_warning_energy.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
-        Me.lbl_warning_energy.Image = My.Resources.BasicIcons.warning_48x48
+        Me.lbl_warning_energy.Image = My.Resources.Resources.warning_48x48
         Me.lbl_warning_energy.Name = "lbl_warning_energy"
         '
         'panel_no_data_2
@@ -87,7 +87,7 @@ Partial Class ExplosiveCharts
         '
         resources.ApplyResources(Me.lbl_warning_vod, "lbl_warning_vod")
         Me.lbl_warning_vod.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
-        Me.lbl_warning_vod.Image = My.Resources.BasicIcons.warning_48x48
+        Me.lbl_warning_vod.Image = My.Resources.Resources.warning_48x48
         Me.lbl_warning_vod.Name = "lbl_warning_vod"
         '
         'TableLayoutPanel1

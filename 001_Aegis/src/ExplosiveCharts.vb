@@ -143,7 +143,7 @@ Public Class ExplosiveCharts
 
         VodChart1.ShowDesignValue = _showDesignDiammeter
         VodChart1.UsePracticalVOD = True
-        VodChart1.DataBindings.Add(New Binding(NameOf(VodChart1.DesignChargeDiameter), Me, NameOf(DesignChargeDiameter), True, DataSourceUpdateMode.OnPropertyChanged))
+        VodChart1.DataBindings.Add(New Binding(NameOf(VodChart1.DesignDiameter), Me, NameOf(DesignChargeDiameter), True, DataSourceUpdateMode.OnPropertyChanged))
         VodChart1.DisplayBaseUnits = Me.DisplayBaseUnits
 
         VodChart1.Explosive = _explosive
@@ -153,7 +153,7 @@ Public Class ExplosiveCharts
         EnergyCurveChart1.ShowDesignValue = _showDesignDiammeter
 
         EnergyCurveChart1.UsePracticalVOD = True
-        EnergyCurveChart1.DataBindings.Add(New Binding(NameOf(EnergyCurveChart1.DesignChargeDiameter), Me, NameOf(DesignChargeDiameter), True, DataSourceUpdateMode.OnPropertyChanged))
+        EnergyCurveChart1.DataBindings.Add(New Binding(NameOf(EnergyCurveChart1.DesignDiameter), Me, NameOf(DesignChargeDiameter), True, DataSourceUpdateMode.OnPropertyChanged))
         EnergyCurveChart1.DisplayBaseUnits = Me.DisplayBaseUnits
         EnergyCurveChart1.Explosive = _explosive
 
@@ -172,8 +172,8 @@ Public Class ExplosiveCharts
             lbl_warning_energy.Text = My.Resources.UI_Strings.str_font_size_div_No_Explosive_Selected_br
             lbl_warning_vod.Text = My.Resources.UI_Strings.str_font_size_div_No_Explosive_Selected_br
 
-            lbl_warning_vod.Image = My.Resources.BasicIcons.info_32x32
-            lbl_warning_energy.Image = My.Resources.BasicIcons.info_32x32
+            lbl_warning_vod.Image = My.Resources.Resources.info_32x32
+            lbl_warning_energy.Image = My.Resources.Resources.info_32x32
 
             HidePlots(True)
 
@@ -189,8 +189,8 @@ Public Class ExplosiveCharts
             lbl_warning_vod.Text = My.Resources.UI_Strings.str_font_size_div_VOD_curve_is_required_br
 
             ' In the db state a missing curve is shown as information rather than as an error.
-            lbl_warning_vod.Image = If(CurrentState = ChartState.db, My.Resources.BasicIcons.info_32x32, My.Resources.BasicIcons.error_red_32x32)
-            lbl_warning_energy.Image = If(CurrentState = ChartState.db, My.Resources.BasicIcons.info_32x32, My.Resources.BasicIcons.error_red_32x32)
+            lbl_warning_vod.Image = If(CurrentState = ChartState.db, My.Resources.Resources.info_32x32, My.Resources.Resources.error_red_32x32)
+            lbl_warning_energy.Image = If(CurrentState = ChartState.db, My.Resources.Resources.info_32x32, My.Resources.Resources.error_red_32x32)
 
             HidePlots(True)
             Return False
@@ -204,8 +204,8 @@ Public Class ExplosiveCharts
             lbl_warning_energy.Text = My.Resources.UI_Strings.str_font_size_div_VOD_curve_is_Invalid_br
             lbl_warning_vod.Text = My.Resources.UI_Strings.str_font_size_div_VOD_curve_is_Invalid_br
 
-            lbl_warning_vod.Image = If(CurrentState = ChartState.db, My.Resources.BasicIcons.info_32x32, My.Resources.BasicIcons.error_red_32x32)
-            lbl_warning_energy.Image = If(CurrentState = ChartState.db, My.Resources.BasicIcons.info_32x32, My.Resources.BasicIcons.error_red_32x32)
+            lbl_warning_vod.Image = If(CurrentState = ChartState.db, My.Resources.Resources.info_32x32, My.Resources.Resources.error_red_32x32)
+            lbl_warning_energy.Image = If(CurrentState = ChartState.db, My.Resources.Resources.info_32x32, My.Resources.Resources.error_red_32x32)
 
             HidePlots(True)
 
@@ -219,8 +219,8 @@ Public Class ExplosiveCharts
                 lbl_warning_energy.Text = My.Resources.UI_Strings.str_font_size_div_Charge_diameters_or_VOD
                 lbl_warning_vod.Text = My.Resources.UI_Strings.str_font_size_div_Charge_diameters_or_VOD
 
-                lbl_warning_vod.Image = If(CurrentState = ChartState.db, My.Resources.BasicIcons.info_32x32, My.Resources.BasicIcons.error_red_32x32)
-                lbl_warning_energy.Image = If(CurrentState = ChartState.db, My.Resources.BasicIcons.info_32x32, My.Resources.BasicIcons.error_red_32x32)
+                lbl_warning_vod.Image = If(CurrentState = ChartState.db, My.Resources.Resources.info_32x32, My.Resources.Resources.error_red_32x32)
+                lbl_warning_energy.Image = If(CurrentState = ChartState.db, My.Resources.Resources.info_32x32, My.Resources.Resources.error_red_32x32)
 
                 HidePlots(True)
 

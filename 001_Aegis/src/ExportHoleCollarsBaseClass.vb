@@ -8,6 +8,13 @@ Public MustInherit Class ExportHoleCollarsBaseClass
     Protected _file_name As String
     Protected _stream As Stream
 
+    ''' <summary>The exporter of the item's hole collars to the file, or to the stream when one is given.</summary>
+    Protected Sub New(item As IExportable, file_name As String, Optional stream As Stream = Nothing)
+        _collars = item.GetHoleCollars()
+        _file_name = file_name
+        _stream = stream
+    End Sub
+
     ''' <summary>
     ''' Picks the writer from the file name's extension. Returns Nothing for a Nothing item, an
     ''' empty name or an unrecognised extension.

@@ -10,6 +10,11 @@ Public Class ExportHoleCollarsToCSV
 
     Private _delimiter As String = ","
 
+    Public Sub New(item As IExportable, file_name As String, stream As Stream, delimiter As String)
+        MyBase.New(item, file_name, stream)
+        _delimiter = delimiter
+    End Sub
+
 
     ''' <summary>
     ''' Null collars write nothing. A supplied stream wins over the file name, and an empty collar

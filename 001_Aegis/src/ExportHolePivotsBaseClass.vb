@@ -11,6 +11,13 @@ Public MustInherit Class ExportHolePivotsBaseClass
   Protected _file_name As String
   Protected _stream As Stream
 
+  ''' <summary>The exporter of the item's hole pivots to the file, or to the stream when one is given.</summary>
+  Protected Sub New(item As IExportable, file_name As String, Optional stream As Stream = Nothing)
+    _pivots = item.GetHolePivots()
+    _file_name = file_name
+    _stream = stream
+  End Sub
+
   Public MustOverride Sub Export(is_metric As Boolean)
 
   ''' <summary>

@@ -2,6 +2,12 @@ Imports ProjectTree
 Public MustInherit Class ExportHoleToesBaseClass
     Protected _toes As List(Of Tuple(Of Global.UUBase.Common.Math.Geometry.Point3, RingEntity, Global.UUBase.Common.Core.Hole))
     Protected _file_name As String
+
+    ''' <summary>The exporter of the item's hole toes to the file.</summary>
+    Protected Sub New(item As IExportable, file_name As String)
+        _toes = item.GetHoleToes()
+        _file_name = file_name
+    End Sub
     Public MustOverride Sub Export(is_metric As Boolean)
     ''' <summary>
     ''' The exporter is chosen from the file-name ending: Datamine or DXF. A null item, an empty

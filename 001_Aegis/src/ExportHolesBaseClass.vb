@@ -1,6 +1,15 @@
 Public MustInherit Class ExportHolesBaseClass
     Protected _holes As List(Of Global.UUBase.Common.Core.Hole)
     Protected _file_name As String
+    ''' <summary>The key of the hole's name in the tag of the path ConvertHoleToCADLinearPath makes.</summary>
+    Protected Shared ReadOnly _hole_name_tag As String = UUBase.Common.Core.Constants.HOLE_MANHOLE_ATTRIBUTE_NAME
+
+    ''' <summary>The exporter of the item's holes (a ring set or a scenario) to the file.</summary>
+    Protected Sub New(item As IExportable, stope_name As String, file_name As String)
+        _holes = item.GetHoles()
+        StopeName = stope_name
+        _file_name = file_name
+    End Sub
     Public MustOverride Sub Export(is_metric As Boolean, color As Color)
     ''' <summary>
     ''' This builds a straight two-point path from collar to toe. It is tagged with the hole id and

@@ -45,7 +45,7 @@ Public Class ExportHolesToDM
 
     ' The scale factor is 1 for metric and the metres-to-feet factor otherwise, about 3.2808, so
     ' 10 m becomes about 32.81 ft.
-    Dim dm As UU_IO.Datamine.Writers.DatamineWriter = New UU_IO.Datamine.Writers.DatamineStringsWithAttributesWriter(_file_name, holes, max_name_lengths, If(is_metric, 1, Length.Convert(1, Length.Unit.m, Length.Unit.ft)))
+    Dim dm As UU_IO.Datamine.Writers.DatamineWriter = New UU_IO.Datamine.Writers.DatamineStringsWithAttributesWriter(_file_name, holes, max_name_lengths, max_name_lengths.Keys.ToList(), If(is_metric, 1, Length.Convert(1, Length.Unit.m, Length.Unit.ft)))
     dm.write()
   End Sub
 End Class

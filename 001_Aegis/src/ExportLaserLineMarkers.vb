@@ -96,7 +96,7 @@ Public Class ExportLaserLineMarkersToDM
             {DATAMINE_COLUMN_AZIMUTH, max_ring_azimuth_width}}
         ' The scale is 1 for metric output. For imperial it is the number of feet in one
         ' metre, about 3.28084.
-        Dim dm As New DatamineStringsWithAttributesWriter(_file_name, DMStrings, attribute_widths, If(is_metric, 1, Units.Length.Convert(1, Units.Length.Unit.m, Units.Length.Unit.ft)))
+        Dim dm As New DatamineStringsWithAttributesWriter(_file_name, DMStrings, attribute_widths, attribute_widths.Keys.ToList(), If(is_metric, 1, Units.Length.Convert(1, Units.Length.Unit.m, Units.Length.Unit.ft)))
         dm.write()
 
     End Sub

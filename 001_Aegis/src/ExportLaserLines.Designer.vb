@@ -68,7 +68,7 @@ Partial Class ExportLaserLines
         resources.ApplyResources(Me.dui_DumpRingPivotDistance, "dui_DumpRingPivotDistance")
         Me.dui_DumpRingPivotDistance.MinBaseValue = 0.0R
         Me.dui_DumpRingPivotDistance.Name = "dui_DumpRingPivotDistance"
-        Me.dui_DumpRingPivotDistance.NumberOfSignificantDigits = 3
+        Me.dui_DumpRingPivotDistance.DisplayedDigits = 3
         Me.dui_DumpRingPivotDistance.PushButtonEnabled = True
         Me.dui_DumpRingPivotDistance.PushButtonImage = Nothing
         Me.dui_DumpRingPivotDistance.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.NegativeInfinity
@@ -103,7 +103,7 @@ Partial Class ExportLaserLines
         Me.dui_LaserOffsetVertical.LeaveSpaceForPushButton = False
         resources.ApplyResources(Me.dui_LaserOffsetVertical, "dui_LaserOffsetVertical")
         Me.dui_LaserOffsetVertical.Name = "dui_LaserOffsetVertical"
-        Me.dui_LaserOffsetVertical.NumberOfSignificantDigits = 3
+        Me.dui_LaserOffsetVertical.DisplayedDigits = 3
         Me.dui_LaserOffsetVertical.PushButtonEnabled = True
         Me.dui_LaserOffsetVertical.PushButtonImage = Nothing
         Me.dui_LaserOffsetVertical.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.NegativeInfinity
@@ -127,7 +127,7 @@ Partial Class ExportLaserLines
         Me.dui_LaserOffsetHorizontal.LeaveSpaceForPushButton = False
         resources.ApplyResources(Me.dui_LaserOffsetHorizontal, "dui_LaserOffsetHorizontal")
         Me.dui_LaserOffsetHorizontal.Name = "dui_LaserOffsetHorizontal"
-        Me.dui_LaserOffsetHorizontal.NumberOfSignificantDigits = 3
+        Me.dui_LaserOffsetHorizontal.DisplayedDigits = 3
         Me.dui_LaserOffsetHorizontal.PushButtonEnabled = True
         Me.dui_LaserOffsetHorizontal.PushButtonImage = Nothing
         Me.dui_LaserOffsetHorizontal.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.NegativeInfinity

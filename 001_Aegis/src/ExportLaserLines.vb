@@ -106,16 +106,16 @@ Public Class ExportLaserLines
     Private Sub CreateBindings()
         ' Edits reach the controller as each property changes, so the public properties reflect
         ' the controls without any copying on OK.
-        Me.TextBoxXFilename.CreateNewBinding("Text", Me.m_ExportLaserLinesController, "ExportFileName", DataSourceUpdateMode.OnPropertyChanged, True, True)
-        Me.dui_LaserOffsetHorizontal.CreateNewBinding("BaseValue", Me.m_ExportLaserLinesController, "LaserLineHorizontalOffset", DataSourceUpdateMode.OnPropertyChanged, True, True)
-        Me.dui_LaserOffsetVertical.CreateNewBinding("BaseValue", Me.m_ExportLaserLinesController, "LaserLineVerticalOffset", DataSourceUpdateMode.OnPropertyChanged, True, True)
-        Me.dui_DumpRingPivotDistance.CreateNewBinding("BaseValue", Me.m_ExportLaserLinesController, "RingPivotDistance", DataSourceUpdateMode.OnPropertyChanged, True, True)
+        CreateNewBinding(Me.TextBoxXFilename, "Text", Me.m_ExportLaserLinesController, "ExportFileName", DataSourceUpdateMode.OnPropertyChanged, True, True)
+        CreateNewBinding(Me.dui_LaserOffsetHorizontal, "BaseValue", Me.m_ExportLaserLinesController, "LaserLineHorizontalOffset", DataSourceUpdateMode.OnPropertyChanged, True, True)
+        CreateNewBinding(Me.dui_LaserOffsetVertical, "BaseValue", Me.m_ExportLaserLinesController, "LaserLineVerticalOffset", DataSourceUpdateMode.OnPropertyChanged, True, True)
+        CreateNewBinding(Me.dui_DumpRingPivotDistance, "BaseValue", Me.m_ExportLaserLinesController, "RingPivotDistance", DataSourceUpdateMode.OnPropertyChanged, True, True)
         ' The pivot distance is editable only while the dump correction factor is applied.
-        Me.dui_DumpRingPivotDistance.CreateNewNegatedBinding("IsInputReadOnly", Me.m_ExportLaserLinesController, "ApplyDumpCorrectionFactor", False)
-        Me.chkbox_UseDumpCorrectionFactor.CreateNewBinding("Checked", Me.m_ExportLaserLinesController, "ApplyDumpCorrectionFactor", DataSourceUpdateMode.OnPropertyChanged, True, True)
+        CreateNewNegatedBinding(Me.dui_DumpRingPivotDistance, "IsInputReadOnly", Me.m_ExportLaserLinesController, "ApplyDumpCorrectionFactor", False)
+        CreateNewBinding(Me.chkbox_UseDumpCorrectionFactor, "Checked", Me.m_ExportLaserLinesController, "ApplyDumpCorrectionFactor", DataSourceUpdateMode.OnPropertyChanged, True, True)
         ' OK stays disabled until the controller's IsReadyForApply is true.
-        Me.OKButton.CreateNewBinding("Enabled", Me.m_ExportLaserLinesController, "IsReadyForApply", DataSourceUpdateMode.OnPropertyChanged, True, True)
-        Me.chkbx_project_to_lowest_elevation.CreateNewBinding("Checked", Me.m_ExportLaserLinesController, "ProjectToLowestElevation", DataSourceUpdateMode.OnPropertyChanged, True, True)
+        CreateNewBinding(Me.OKButton, "Enabled", Me.m_ExportLaserLinesController, "IsReadyForApply", DataSourceUpdateMode.OnPropertyChanged, True, True)
+        CreateNewBinding(Me.chkbx_project_to_lowest_elevation, "Checked", Me.m_ExportLaserLinesController, "ProjectToLowestElevation", DataSourceUpdateMode.OnPropertyChanged, True, True)
     End Sub
 
     Private Sub BrowseButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BrowseButton.Click

@@ -9,6 +9,10 @@ Public Class ExportPivotsToCSV
 
     Private _delimiter As String = ","
 
+    Public Sub New(item As IExportable, file_name As String, Optional stream As Stream = Nothing)
+        MyBase.New(item, file_name, stream)
+    End Sub
+
 
     ''' <summary>
     ''' Null pivots write nothing. A supplied stream wins over the file name, and an empty pivot

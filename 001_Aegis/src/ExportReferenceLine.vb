@@ -9,6 +9,12 @@ Partial Public MustInherit Class ExportReferenceLineBaseClass
     Protected _ReferenceLines As List(Of AegisPath)
     Protected _file_name As String
 
+    ''' <summary>The exporter of the item's reference lines to the file.</summary>
+    Protected Sub New(item As IExportable, file_name As String)
+        _ReferenceLines = item.GetReferenceLines()
+        _file_name = file_name
+    End Sub
+
 
     Public MustOverride Sub Export(is_metric As Boolean)
 

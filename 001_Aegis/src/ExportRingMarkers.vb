@@ -84,7 +84,7 @@ Partial Public Class ExportRingMarkersToDM
             {DATAMINE_COLUMN_RING, max_ring_name_width},
             {DATAMINE_COLUMN_AZIMUTH, max_ring_azimuth_width}}
         ' The scale is 1 for metric; imperial uses the feet in one metre, about 3.28084.
-        Dim dm As New DatamineStringsWithAttributesWriter(_output_file, DMStrings, attribute_widths, If(is_metric, 1, Units.Length.Convert(1, Units.Length.Unit.m, Units.Length.Unit.ft)))
+        Dim dm As New DatamineStringsWithAttributesWriter(_output_file, DMStrings, attribute_widths, attribute_widths.Keys.ToList(), If(is_metric, 1, Units.Length.Convert(1, Units.Length.Unit.m, Units.Length.Unit.ft)))
         dm.write()
 
     End Sub

@@ -129,7 +129,7 @@ Public Class ExportScenario
             End With
 
             ' The file is stamped with the running application version.
-            importedProjected.saveAs(m_recentExportFolderPath, Global.calmeZo.Aegis.Base.Version.Current)
+            importedProjected.saveAs(m_recentExportFolderPath, Global.calmeZo.Aegis.Base.Version.MostRecent)
 
         End Using
 

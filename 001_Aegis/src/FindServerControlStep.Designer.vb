@@ -84,7 +84,7 @@ Partial Class FindServerControlStep
         Me.ScanningProgressBar.BackColor = System.Drawing.Color.Transparent
         resources.ApplyResources(Me.ScanningProgressBar, "ScanningProgressBar")
         Me.ScanningProgressBar.ForeColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
-        Me.ScanningProgressBar.ImageSize = calmeZo.UI.Controls.Modules.ImageSize.Medium
+        Me.ScanningProgressBar.ImageSize = calmeZo.UI.Controls.Modules.ImageSize.Px20
         Me.ScanningProgressBar.InnerColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
         Me.ScanningProgressBar.InnerMargin = 0
         Me.ScanningProgressBar.InnerWidth = 0
@@ -97,7 +97,7 @@ Partial Class FindServerControlStep
         Me.ScanningProgressBar.ProgressWidth = 2
         Me.ScanningProgressBar.SecondaryFont = New System.Drawing.Font("", 36.0!)
         Me.ScanningProgressBar.StartAngle = 270
-        Me.ScanningProgressBar.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.Normal
+        Me.ScanningProgressBar.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.InProgress
         Me.ScanningProgressBar.Style = System.Windows.Forms.ProgressBarStyle.Marquee
         Me.ScanningProgressBar.SubscriptColor = System.Drawing.Color.FromArgb(CType(CType(166, Byte), Integer), CType(CType(166, Byte), Integer), CType(CType(166, Byte), Integer))
         Me.ScanningProgressBar.SubscriptMargin = New System.Windows.Forms.Padding(10, -35, 0, 0)

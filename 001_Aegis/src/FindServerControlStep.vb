@@ -163,20 +163,20 @@ Public Class FindServerControlStep
         ' An empty address or a port of 0 skips the check entirely. healthCheck then stays Nothing
         ' and the step reports that no server was found.
         If String.IsNullOrEmpty(networkname) = False AndAlso port > 0 Then
-            ScanningProgressBar.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.Normal
+            ScanningProgressBar.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.InProgress
             ScanningProgressBar.Visible = True
             StatusLabel.Text = String.Format(My.Resources.UI_Strings.str_Scanning0ForAServer, networkname)
             ' The check runs on a worker task so the UI stays responsive. The Await resumes on the
             ' UI thread before the labels are updated.
             healthCheck = Await Task.Run(Async Function() As Task(Of HealthCheck)
-                                             Return Await LicensingService.Client.CheckNetworkAddressForServer(networkname, PortNumber.Value)
+                                             Return Await LicensingService.Client.CheckServerHealthAsync(networkname, PortNumber.Value)
                                          End Function)
         End If
 
         ScanButton.Enabled = True
         If healthCheck Is Nothing Then
-            ScanningProgressBar.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.[Error]
-            If cbo_server_type.SelectedEnumValue = Aegis.Licensing.LicensingEnums.ServerType.Local Then
+            ScanningProgressBar.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.Fail
+            If CType(cbo_server_type.SelectedEnumValue, Aegis.Licensing.LicensingEnums.ServerType) = Aegis.Licensing.LicensingEnums.ServerType.Local Then
                 StatusLabel.Text = String.Format(My.Resources.UI_Strings.str_ActivatedServerNotFound)
             Else
                 StatusLabel.Text = String.Format(My.Resources.UI_Strings.str_NoServerFoundAt01, networkname, port)

@@ -312,7 +312,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub CreateRingSetMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub CreateRingSetMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles createRingSetButton.Click
         Dim voidMeshList As IEnumerable(Of AegisMesh)
 
         voidMeshList = myu.ActiveProject.GetAllMeshesOfType(AegisMesh.MeshType.Void)
@@ -388,7 +388,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub CreateRingsetByFileFormatMenuItem_Click(sender As Object, e As EventArgs) Handles DeleteActiveRingSetMenuItem.Click
+    Private Sub CreateRingsetByFileFormatMenuItem_Click(sender As Object, e As EventArgs)
 
         ImportDrillholesByPolygon()
     End Sub

@@ -1216,9 +1216,9 @@ Public Class GlobalSettings
 
 			' These objects write to the stream in the same order LoadUserSettings reads them
 			' back.
-			_default.WriteToStream(aegis_file_stream, calmeZo.Aegis.Base.Version.Current)
+			_default.WriteToStream(aegis_file_stream, calmeZo.Aegis.Base.Version.MostRecent)
 			_modelTuningCoefficents.writeToStream(aegis_file_stream)
-			_theme.writeToStream(aegis_file_stream, calmeZo.Aegis.Base.Version.Current)
+			_theme.writeToStream(aegis_file_stream, calmeZo.Aegis.Base.Version.MostRecent)
 			binary_writer.Write(_ribbonminimized)
 
 			' Empty-valued entries are removed from the live map before writing, so they also
@@ -1258,7 +1258,7 @@ Public Class GlobalSettings
 				binary_writer.Flush()
 
 				For Each item As GalleryImageItem In _reportimagegallary
-					item.WriteToStream(aegis_file_stream, calmeZo.Aegis.Base.Version.Current)
+					item.WriteToStream(aegis_file_stream, calmeZo.Aegis.Base.Version.MostRecent)
 				Next
 			Else
 				binary_writer.Write(0)
@@ -1272,7 +1272,7 @@ Public Class GlobalSettings
 				binary_writer.Flush()
 
 				For Each item As UUBase.Common.Classes.AngularConverter In _dumpConventions
-					item.Write(aegis_file_stream, calmeZo.Aegis.Base.Version.Current)
+					item.Write(aegis_file_stream, calmeZo.Aegis.Base.Version.MostRecent)
 				Next
 			Else
 				binary_writer.Write(0)
@@ -1284,7 +1284,7 @@ Public Class GlobalSettings
 				binary_writer.Flush()
 
 				For Each item As UUBase.Common.Classes.AngularConverter In _rotationConventions
-					item.Write(aegis_file_stream, calmeZo.Aegis.Base.Version.Current)
+					item.Write(aegis_file_stream, calmeZo.Aegis.Base.Version.MostRecent)
 				Next
 			Else
 				binary_writer.Write(0)
@@ -1295,7 +1295,7 @@ Public Class GlobalSettings
 			If Not _legends Is Nothing Then
 				binary_writer.Write(_legends.Count)
 				For Each item In _legends
-					item.Write(aegis_file_stream, calmeZo.Aegis.Base.Version.Current)
+					item.Write(aegis_file_stream, calmeZo.Aegis.Base.Version.MostRecent)
 				Next
 			Else
 				binary_writer.Write(0)
@@ -1324,7 +1324,7 @@ Public Class GlobalSettings
 			If _recentdocuments IsNot Nothing Then
 				writer.Write(_recentdocuments.Count)
 				For Each header In _recentdocuments
-					header.writeToStream(stream, calmeZo.Aegis.Base.Version.Current)
+					header.writeToStream(stream, calmeZo.Aegis.Base.Version.MostRecent)
 				Next
 			Else
 				writer.Write(0)

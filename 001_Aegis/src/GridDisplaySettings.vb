@@ -18,6 +18,20 @@ Partial Public Class GridDisplaySettings
 
 #Region "Constructors"
 
+	''' <summary>Grid lines shown, each axis with the default axis settings.</summary>
+	Public Sub New()
+		m_ShowGridLines = True
+		m_XAxisDisplaySettings = New AxisDisplaySettings()
+		m_YAxisDisplaySettings = New AxisDisplaySettings()
+		m_ZAxisDisplaySettings = New AxisDisplaySettings()
+	End Sub
+
+	''' <summary>Settings read from a stream written by <see cref="Write"/>.</summary>
+	Public Sub New(inputStream As System.IO.Stream)
+		Me.New()
+		Read(inputStream)
+	End Sub
+
 #End Region
 
 #Region "Property Notification"
@@ -208,7 +222,7 @@ Partial Public Class GridDisplaySettings
 
 		ms = New MemoryStream
 
-		Write(ms, Version.Release)
+		Write(ms, calmeZo.Aegis.Base.Version.MostRecent)
 
 		ms.Seek(0, SeekOrigin.Begin)
 

@@ -372,13 +372,13 @@ Public Class HoleLengthCommandErrorMessageFormatter
                 ' the decimal settings held in the fields. The resulting text is passed as
                 ' argument 0 to the resource format string.
                 Case AbstractUndoableCommand.ErrorCodes.AResultingChangeWouldMakeTheHoleLengthLessThanTheSmallestHoleLength
-                    length_converter = New LengthConverter(Units.MilliMetres)
+                    length_converter = New LengthConverter(LengthConverter.IDX_mm)
                     formatted_hole_length = _min_hole_length.FormatDecimal(length_converter, _max_after_decimal, _min_after_decimal, _remove_trailing_zeros)
                     error_string = String.Format(My.Resources.UI_Strings.str_Hole_length_cannot_be_less_than_or, formatted_hole_length)
                 ' The maximum length is formatted the same way as the minimum in the case above,
                 ' then passed as argument 0 to the greater-than message.
                 Case AbstractUndoableCommand.ErrorCodes.AResultingChangeWouldMakeTheHoleLengthGreaterThanTheLongestHoleLength
-                    length_converter = New LengthConverter(Units.MilliMetres)
+                    length_converter = New LengthConverter(LengthConverter.IDX_mm)
                     formatted_hole_length = _max_hole_length.FormatDecimal(length_converter, _max_after_decimal, _min_after_decimal, _remove_trailing_zeros)
                     error_string = String.Format(My.Resources.UI_Strings.str_Hole_length_cannot_be_greater_than, formatted_hole_length)
                 ' Shared codes not listed above, such as ones other commands raise, yield an empty

@@ -93,5 +93,88 @@ Public Module HoleExtensions
     re.HolesManuallyChanged({hole})
   End Sub
 
+  ''' <summary>
+  ''' The hole drilled again (about its pivot, at another rotation) so that its toe lies the
+  ''' distance given from the other hole's toe; of the rotations that do, the one nearest the
+  ''' hole's own is taken. Unless crossing is allowed the hole stays on its side of the other one
+  ''' (after it when the other hole is the previous one, before it otherwise). False, and the hole
+  ''' unchanged, when no rotation within a quarter turn gives that spacing.
+  ''' </summary>
+  <Extension()>
+  Public Function UpdateHoleWithDesiredToeSpacing(hole As UUBase.Common.Core.Hole, ringSet As RingSet, re As RingEntity, other As UUBase.Common.Core.Hole,
+                                                  distance As Double, otherIsPrevious As Boolean, Optional allowCrossing As Boolean = False) As Boolean
+    Return UpdateHoleWithDesiredSpacing(hole, ringSet, re, other, distance, otherIsPrevious, allowCrossing,
+                                        Function(h) UUBase.Common.Math.Geometry.Point3.distanceBetween(h.Toe, other.Toe))
+  End Function
+
+  ''' <summary>
+  ''' As <see cref="UpdateHoleWithDesiredToeSpacing"/>, the distance taken between the collars.
+  ''' </summary>
+  <Extension()>
+  Public Function UpdateHoleWithDesiredCollarSpacing(hole As UUBase.Common.Core.Hole, ringSet As RingSet, re As RingEntity, other As UUBase.Common.Core.Hole,
+                                                     distance As Double, otherIsPrevious As Boolean, Optional allowCrossing As Boolean = False) As Boolean
+    Return UpdateHoleWithDesiredSpacing(hole, ringSet, re, other, distance, otherIsPrevious, allowCrossing,
+                                        Function(h) UUBase.Common.Math.Geometry.Point3.distanceBetween(h.Collar, other.Collar))
+  End Function
+
+  Private Function UpdateHoleWithDesiredSpacing(hole As UUBase.Common.Core.Hole, ringSet As RingSet, re As RingEntity, other As UUBase.Common.Core.Hole,
+                                                distance As Double, otherIsPrevious As Boolean, allowCrossing As Boolean,
+                                                spacing As Func(Of UUBase.Common.Core.Hole, Double)) As Boolean
+    If hole Is Nothing OrElse other Is Nothing OrElse re Is Nothing OrElse ringSet Is Nothing Then Return False
+    If Double.IsNaN(distance) OrElse distance < 0 Then Return False
+    Dim current = hole.CalculateRotationAngle(False)
+    Dim otherRotation = other.CalculateRotationAngle(False)
+    If Double.IsNaN(current) Then Return False
+
+    ' The spacing less the distance wanted, for the hole drilled at a rotation; NaN when no hole.
+    Dim miss = Function(rotation As Double) As Double
+                 Dim drilled = HoleFactory.NewHoleAtRotation(rotation, hole, ringSet, re)
+                 If drilled Is Nothing OrElse drilled.Item1 Is Nothing OrElse drilled.Item1.Toe Is Nothing Then Return Double.NaN
+                 Return spacing(drilled.Item1) - distance
+               End Function
+    ' Whether a rotation keeps the hole on its side of the other one.
+    Dim allowed = Function(rotation As Double) As Boolean
+                    If allowCrossing OrElse Double.IsNaN(otherRotation) Then Return True
+                    Dim fromOther = Math.IEEERemainder(rotation - otherRotation, 2 * Math.PI)
+                    Return If(otherIsPrevious, fromOther > 0, fromOther < 0)
+                  End Function
+
+    Const STEP_ As Double = Math.PI / 720
+    Dim best As Double = Double.NaN
+    For Each direction In {1, -1}
+      Dim previous = miss(current)
+      If previous = 0 Then best = current : Exit For
+      For k As Integer = 1 To 360
+        Dim a = current + direction * (k - 1) * STEP_
+        Dim b = current + direction * k * STEP_
+        If Not allowed(b) Then Exit For
+        Dim value = miss(b)
+        If Double.IsNaN(value) OrElse Double.IsNaN(previous) Then previous = value : Continue For
+        If Math.Sign(value) <> Math.Sign(previous) Then
+          ' Halving between the two rotations on either side of the distance wanted.
+          Dim low = a, lowValue = previous, high = b
+          For i As Integer = 1 To 30
+            Dim mid = (low + high) / 2
+            Dim midValue = miss(mid)
+            If Double.IsNaN(midValue) Then Exit For
+            If Math.Sign(midValue) = Math.Sign(lowValue) Then low = mid : lowValue = midValue Else high = mid
+          Next
+          Dim found = (low + high) / 2
+          If Double.IsNaN(best) OrElse Math.Abs(found - current) < Math.Abs(best - current) Then best = found
+          Exit For
+        End If
+        previous = value
+      Next
+    Next
+    If Double.IsNaN(best) Then
+      RingEntityActions.RemoveUnusedPivots(re)
+      Return False
+    End If
+    Dim result = HoleFactory.NewHoleAtRotation(best, hole, ringSet, re)
+    If result Is Nothing Then Return False
+    ApplyDrilledHole(hole, result.Item1, result.Item2, re)
+    Return True
+  End Function
+
 End Module
 End Namespace

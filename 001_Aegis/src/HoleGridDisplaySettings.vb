@@ -93,7 +93,7 @@ Public Class HoleGridDisplaySettings
         Get
             ' Derived from Units and has no setter of its own. Listeners learn of changes only
             ' through ColumnSpecificUnitsEnabledChanged, which the Units setter raises.
-            Return Me.Units = CalteNor.AwesomeGridEnumerations.GridUnits.ColumnSpecificUnits
+            Return Me.Units = CalteNor.AwesomeGridEnumerations.GridUnits.ColumnSpecific
         End Get
     End Property
 

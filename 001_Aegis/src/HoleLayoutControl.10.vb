@@ -30,10 +30,13 @@ Partial Public Class HoleLayoutControl
 
         Public Property point As Point3
 
+        Public Sub New(point As Point3)
+            Me.point = point
+        End Sub
+
     End Class
 
 
-    Private activeRing As RingEntity
     Private referenceLineVisible As Boolean
 
 
@@ -59,8 +62,8 @@ Partial Public Class HoleLayoutControl
     Private Sub UpdateRingsBehindChargesLineStyle()
         ringsBehindChargesLineStyle = _global.Theme.LightTableProperties.LightTableRingsBehindChargesLineStyle
 
-        If ringRenderer IsNot Nothing Then
-            ringRenderer.LightTableRingsBehindChargesLineStyle = ringsBehindChargesLineStyle
+        If _renderer IsNot Nothing Then
+            _renderer.LightTableRingsBehindChargesLineStyle = ringsBehindChargesLineStyle
         End If
 
         Invalidate()
@@ -83,12 +86,12 @@ Partial Public Class HoleLayoutControl
         End If
 
         If _global IsNot Nothing AndAlso _global.ActiveProject IsNot Nothing AndAlso _global.ActiveProject.ActiveScenario IsNot Nothing AndAlso adjacentRingDisplaySettings IsNot Nothing Then
-            foundAdjacentRings = FindAdjacentRings(activeRing, _global.ActiveProject.ActiveScenario.RingSets, adjacentRingDisplaySettings.AdjacentRingTolerance)
+            foundAdjacentRings = FindAdjacentRings(_ringEntity, _global.ActiveProject.ActiveScenario.RingSets, adjacentRingDisplaySettings.AdjacentRingTolerance)
         End If
 
-        If ringRenderer IsNot Nothing Then
-            ringRenderer.AdjacentRingSettings = adjacentRingDisplaySettings
-            ringRenderer.AdjacentRings = foundAdjacentRings
+        If _renderer IsNot Nothing Then
+            _renderer.AdjacentRingSettings = adjacentRingDisplaySettings
+            _renderer.AdjacentRings = foundAdjacentRings
         End If
 
         Invalidate()
@@ -131,7 +134,7 @@ Partial Public Class HoleLayoutControl
         ExtendContractHolesHandler()
     End Sub
     Private Sub ExtendContractHolesHandler()
-        ShowChildForm(New ExtendContractHoles(_global, activeRing))
+        ShowChildForm(New ExtendContractHoles(_global, _ringEntity))
     End Sub
     Private Sub HoleLayoutDeleteHoleHandler(ByVal sender As Object, ByVal e As HoleLayoutContextMenu.HoleLayoutContextEventArgs)
         DeleteHoleHandler()
@@ -146,12 +149,12 @@ Partial Public Class HoleLayoutControl
         ShowChildForm(New DeleteMultipleCharges(_global))
     End Sub
     Private Sub HoleLayoutIsosurfaceRingsHandler(sender As Object, e1 As EventArgs)
-        ShowChildForm(New IsosurfaceRingsForm(_global, activeRing))
+        ShowChildForm(New IsosurfaceRingsForm(_global, _ringEntity))
     End Sub
     Private Sub ExplodeSlotCommand()
         ' Without _global there is no action service, so the command does nothing.
         If _global IsNot Nothing Then
-            _global.Actions.ExplodeSlot(activeRing)
+            _global.Actions.ExplodeSlot(_ringEntity)
         End If
     End Sub
 
@@ -178,7 +181,7 @@ Partial Public Class HoleLayoutControl
                 ' Cell-plane and elevation grids share GridOverlayToDisplay, so checking one
                 ' replaces the other. Unchecking this item clears the overlay even if the
                 ' elevation grid was showing.
-                .GridOverlayToDisplay = If(cellPlaneItem.Checked, SettingsEnumerations.GridType.Grid, SettingsEnumerations.GridType.NoGridOverlay)
+                .GridOverlayToDisplay = If(cellPlaneItem.Checked, SettingsEnumerations.GridType.Grid, SettingsEnumerations.GridType.None)
                 .GridDisplaySettings.ShowGridLines = cellPlaneItem.Checked
             End With
         End If
@@ -190,7 +193,7 @@ Partial Public Class HoleLayoutControl
         If _global IsNot Nothing AndAlso _global.ActiveProject IsNot Nothing AndAlso _global.ActiveProject.ActiveScenario IsNot Nothing AndAlso _global.ActiveProject.ActiveScenario.ActiveRingSet IsNot Nothing Then
             With _global.ActiveProject.ActiveScenario.ActiveRingSet.DisplaySettings.RingViewDisplaySettings
                 ' Unlike the cell-plane item, this leaves ShowGridLines unchanged.
-                .GridOverlayToDisplay = If(elevationGridItem.Checked, SettingsEnumerations.GridType.Elevation, SettingsEnumerations.GridType.NoGridOverlay)
+                .GridOverlayToDisplay = If(elevationGridItem.Checked, SettingsEnumerations.GridType.Elevation, SettingsEnumerations.GridType.None)
             End With
         End If
     End Sub
@@ -199,7 +202,7 @@ Partial Public Class HoleLayoutControl
         AdjustCollarToePositionHandler()
     End Sub
     Private Sub AdjustCollarToePositionHandler()
-        Dim form As New AdjustManualCollarToeSpacing(_global, activeRing)
+        Dim form As New AdjustManualCollarToeSpacing(_global, _ringEntity)
         ' A form shown with ShowDialog is not disposed on close, so it is disposed here even
         ' if the dialog throws.
         Try
@@ -220,13 +223,13 @@ Partial Public Class HoleLayoutControl
         Dim state As ViewPlaneState
 
         ' Nothing happens without a renderer, because the state's plane is taken from it.
-        If ringRenderer IsNot Nothing Then
+        If _renderer IsNot Nothing Then
             state = ViewPlaneState.getInstance()
-            state.Plane = ringRenderer.Plane
+            state.Plane = _renderer.Plane
             ' The shared state is bound to the menu item before it is activated. The plane is
             ' copied from the renderer on every click.
-            ControlStateManager.RegisterState(state, viewPlaneItem)
-            ControlStateManager.ActivateState(state)
+            ControlStateManager.attach(state, viewPlaneItem)
+            ControlStateManager.execute(state)
             PanToPlane()
         End If
     End Sub
@@ -258,13 +261,13 @@ Partial Public Class HoleLayoutControl
     ''' made elsewhere are reflected.
     ''' </summary>
     Private Sub RefreshMenuItemStates()
-        If ringRenderer IsNot Nothing AndAlso _global IsNot Nothing AndAlso _global.InteractionObject IsNot Nothing Then
+        If _renderer IsNot Nothing AndAlso _global IsNot Nothing AndAlso _global.InteractionObject IsNot Nothing Then
             If _global.InteractionObject.ActiveRingsetDisplaySettings IsNot Nothing AndAlso _global.InteractionObject.ActiveRingsetDisplaySettings.RingViewDisplaySettings IsNot Nothing AndAlso _global.InteractionObject.ActiveRingsetDisplaySettings.RingViewDisplaySettings.ToeCircleOverlayDisplaySettings IsNot Nothing Then
                 circleOverlaysItem.Checked = _global.InteractionObject.ActiveRingsetDisplaySettings.RingViewDisplaySettings.ToeCircleOverlayDisplaySettings.DrawCirclesForAllElements
             End If
         End If
 
-        If ringRenderer IsNot Nothing Then referenceLineItem.Checked = referenceLineVisible
+        If _renderer IsNot Nothing Then referenceLineItem.Checked = referenceLineVisible
         If _ringSet IsNot Nothing Then
             ' Both grid checks derive from one enum value, so at most one of them is checked.
             cellPlaneItem.Checked = (_ringSet.DisplaySettings.RingViewDisplaySettings.GridOverlayToDisplay = SettingsEnumerations.GridType.Grid)

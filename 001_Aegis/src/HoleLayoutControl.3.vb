@@ -12,35 +12,23 @@ Imports UUBase
 Partial Public Class HoleLayoutControl
     Inherits StopeSectionControl2
 
-    Private ydi As RingRenderer2D
-    Private ydm As PrimingPoint
-
-    Private ydn As RingEntity
-    Private ydo As PointF
-    Private ydp As Point3
     Private ydq As Boolean
-    Private yed As Integer
-    Private yee As PivotingRegion2
-    Private yem As Hole
-    Private yen As Charge
-    Private yeo As SlotDeck
-    Private yep As PrimingPoint
 
     Private Function ygu(ByVal a As Point) As Hole
         Dim hole As Hole
-        Dim point As PointF = ydi.screenTo2DModel(a.X, a.Y)
-        Dim plane As Plane3 = ydn.Ring.plane
+        Dim point As PointF = _renderer.screenTo2DModel(a.X, a.Y)
+        Dim plane As Plane3 = _ringEntity.Ring.plane
         ' Holding Control keeps the hole's original length: the new hole is cut back or extended
-        ' along its new direction to yem.length.
+        ' along its new direction to _selectedHole.length.
         If ModifierKeys = Keys.Control Then
             Me.Cursor = Cursors.Cross
-            Dim hole2 As Hole = ygv(ydn, yem, a, ydo, ydp)
+            Dim hole2 As Hole = ygv(_ringEntity, _selectedHole, a, _start, _startWorld)
             If hole2 IsNot Nothing Then
-                hole2.Toe = New Line(hole2.Collar, hole2.Toe).getPointAt(yem.length)
+                hole2.Toe = New Line(hole2.Collar, hole2.Toe).getPointAt(_selectedHole.length)
             End If
             hole = hole2
         Else
-            hole = ygv(ydn, yem, a, ydo, ydp)
+            hole = ygv(_ringEntity, _selectedHole, a, _start, _startWorld)
         End If
         Return hole
     End Function
@@ -49,12 +37,12 @@ Partial Public Class HoleLayoutControl
         If a Is Nothing Then Return Nothing
         If SelectedHole Is Nothing Then Return Nothing
         If e Is Nothing Then Return Nothing
-        ' The offset is measured from the drag start (ydo), not the previous mouse event, so each
-        ' move applies the total drag to the start point ydp.
-        Dim val As VectorF = VectorF.FromDifferenceOf(ydi.screenTo2DModel(c.X, c.Y), d)
+        ' The offset is measured from the drag start (_start), not the previous mouse event, so each
+        ' move applies the total drag to the start point _startWorld.
+        Dim val As VectorF = VectorF.FromDifferenceOf(_renderer.screenTo2DModel(c.X, c.Y), d)
         Dim plane As Plane3 = a.Ring.plane
-        Dim point2 As PointF = ydi.To2d(e)
-        Dim movedPoint As Point3 = plane.project(ydi.Model2DToWorld(point2 + val))
+        Dim point2 As PointF = _renderer.To2d(e)
+        Dim movedPoint As Point3 = plane.project(_renderer.Model2DToWorld(point2 + val))
         Dim pivotingRegion As PivotingRegion2 = a.PivotingRegion
         ' The drag line runs from the moved collar point to the hole's original toe, flattened
         ' onto the ring plane.
@@ -94,104 +82,104 @@ Partial Public Class HoleLayoutControl
     Private Function ygw(ByVal a As Point) As Hole
         If ModifierKeys = Keys.Control Then
             Me.Cursor = Cursors.Cross
-            ygs(ydn, yem, a, ydo, ydp)
+            DragHolePivotKeepingDirection(_ringEntity, _selectedHole, a, _start, _startWorld)
             Return Nothing
         End If
-        Return ygt(ydn, yem, a, ydo)
+        Return DragHolePivot(_ringEntity, _selectedHole, a, _start)
     End Function
 
     Private Sub ygx(ByVal a As Point)
-        Dim val As VectorF = VectorF.FromDifferenceOf(ydi.screenTo2DModel(a.X, a.Y), ydo)
-        Dim point3 As Point3 = ydp + ydi.Model2DToWorld(val)
-        Dim point4 As Point3 = yen.Hole.Polyline.GetPointOnPolyline(point3)
-        Dim num As Double = yen.Hole.Polyline.getProjectionComponent(point4)
+        Dim val As VectorF = VectorF.FromDifferenceOf(_renderer.screenTo2DModel(a.X, a.Y), _start)
+        Dim point3 As Point3 = _startWorld + _renderer.Model2DToWorld(val)
+        Dim point4 As Point3 = _selectedCharge.Hole.Polyline.GetPointOnPolyline(point3)
+        Dim num As Double = _selectedCharge.Hole.Polyline.getProjectionComponent(point4)
         Dim num2 As Double = 0
         ' If the requested collar is invalid, the returned alternative is used instead. NaN means
         ' there is no usable position, and the charge is left unchanged.
-        If Not yen.TryGetValidCollar(num, num2, 0.001, 0, 0, 0.00001) Then
+        If Not _selectedCharge.TryGetValidCollar(num, num2, 0.001, 0, 0, 0.00001) Then
             If Double.IsNaN(num2) Then Return
             num = num2
         End If
-        yen.UpdateCollar(num)
+        _selectedCharge.UpdateCollar(num)
     End Sub
 
     Private Sub ygy(ByVal a As Point)
-        Dim val As VectorF = VectorF.FromDifferenceOf(ydi.screenTo2DModel(a.X, a.Y), ydo)
-        Dim point3 As Point3 = ydp + ydi.Model2DToWorld(val)
-        Dim point4 As Point3 = yen.Hole.Polyline.GetPointOnPolyline(point3)
-        Dim num As Double = yen.Hole.Polyline.getProjectionComponent(point4)
+        Dim val As VectorF = VectorF.FromDifferenceOf(_renderer.screenTo2DModel(a.X, a.Y), _start)
+        Dim point3 As Point3 = _startWorld + _renderer.Model2DToWorld(val)
+        Dim point4 As Point3 = _selectedCharge.Hole.Polyline.GetPointOnPolyline(point3)
+        Dim num As Double = _selectedCharge.Hole.Polyline.getProjectionComponent(point4)
         Dim num2 As Double = 0
         ' Same fallback rule as for the collar: a NaN alternative leaves the toe unchanged.
-        If Not yen.TryGetValidToe(num, num2, 0.001, 0, 0) Then
+        If Not _selectedCharge.TryGetValidToe(num, num2, 0.001, 0, 0) Then
             If Double.IsNaN(num2) Then Return
             num = num2
         End If
-        yen.UpdateToe(num)
+        _selectedCharge.UpdateToe(num)
     End Sub
 
     Private Sub ygz(ByVal a As Point)
-        If ydp Is Nothing OrElse ydm Is Nothing OrElse ydm.Charge Is Nothing OrElse ydm.Charge.Hole Is Nothing Then Return
-        Dim val As VectorF = VectorF.FromDifferenceOf(ydi.screenTo2DModel(a.X, a.Y), ydo)
-        Dim point3 As Point3 = ydp + ydi.Model2DToWorld(val)
-        Dim point4 As Point3 = ydm.Charge.chargePolyline.GetPointOnPolyline(point3)
+        If _startWorld Is Nothing OrElse _holePoint Is Nothing OrElse _holePoint.Charge Is Nothing OrElse _holePoint.Charge.Hole Is Nothing Then Return
+        Dim val As VectorF = VectorF.FromDifferenceOf(_renderer.screenTo2DModel(a.X, a.Y), _start)
+        Dim point3 As Point3 = _startWorld + _renderer.Model2DToWorld(val)
+        Dim point4 As Point3 = _holePoint.Charge.chargePolyline.GetPointOnPolyline(point3)
         ' Position is counted back from the end of the charge polyline. For example, a length of
         ' 10 and a projection of 3 give 7. It is then clamped to 0..charge length.
-        Dim num As Double = ydm.Charge.chargePolyline.Length - ydm.Charge.chargePolyline.getProjectionComponent(point4)
-        num = System.Math.Max(0, System.Math.Min(num, ydm.Charge.length))
-        ' Small moves under 0.25 are ignored unless this primer is yep, so the primer does not
+        Dim num As Double = _holePoint.Charge.chargePolyline.Length - _holePoint.Charge.chargePolyline.getProjectionComponent(point4)
+        num = System.Math.Max(0, System.Math.Min(num, _holePoint.Charge.length))
+        ' Small moves under 0.25 are ignored unless this primer is _selectedPrimer, so the primer does not
         ' jitter at drag start.
-        If ydm Is yep OrElse System.Math.Abs(ydm.relativePosition - num) > 0.25 Then
+        If _holePoint Is _selectedPrimer OrElse System.Math.Abs(_holePoint.relativePosition - num) > 0.25 Then
             ydq = True
-            ydm.relativePosition = num
-            SelectedPrimer = ydm
-            ydn.PrimersManuallyChanged()
-            showMouseAnnotation(LengthToString(ydm.Charge.Hole.getProjectionComponent(ydm.Charge.toe) - ydm.relativePosition))
+            _holePoint.relativePosition = num
+            SelectedPrimer = _holePoint
+            _ringEntity.PrimersManuallyChanged()
+            showMouseAnnotation(LengthToString(_holePoint.Charge.Hole.getProjectionComponent(_holePoint.Charge.toe) - _holePoint.relativePosition))
         End If
     End Sub
 
     Private Sub yha(ByVal a As Double, ByVal b As Line, ByVal c As Integer)
         ' The collar must stay at least MinChargeLength (plus 1e-6) before the deck toe, and not
         ' pass the next deck's toe.
-        a = System.Math.Min(a, b.getProjectionComponentOf(yeo.Toe) - ydn.SlotParameters.MinChargeLength - 0.000001)
-        If (ydn.Ring.Slot.Decks.Count > c + 1) Then
-            a = System.Math.Max(a, b.getProjectionComponentOf(ydn.Ring.Slot.Decks(c + 1).Toe))
+        a = System.Math.Min(a, b.getProjectionComponentOf(_selectedSlotDeck.Toe) - _ringEntity.SlotParameters.MinChargeLength - 0.000001)
+        If (_ringEntity.Ring.Slot.Decks.Count > c + 1) Then
+            a = System.Math.Max(a, b.getProjectionComponentOf(_ringEntity.Ring.Slot.Decks(c + 1).Toe))
         End If
         ' The parameter is stored as the negated signed distance from the slot coordinate plane.
-        yeo.CollarParameter = -CType(ydn.Ring.Slot.Coordinates, Plane3).signedDistanceTo(b.getPointAt(a))
+        _selectedSlotDeck.CollarParameter = -CType(_ringEntity.Ring.Slot.Coordinates, Plane3).signedDistanceTo(b.getPointAt(a))
     End Sub
 
     Private Sub yhb(ByVal a As Double, ByVal b As Line, ByVal c As Integer)
         ' The toe must stay at least MinChargeLength (plus 1e-6) past the deck collar, and not
         ' pass the previous deck's collar.
-        a = System.Math.Max(a, b.getProjectionComponentOf(yeo.Collar) + ydn.SlotParameters.MinChargeLength + 0.000001)
+        a = System.Math.Max(a, b.getProjectionComponentOf(_selectedSlotDeck.Collar) + _ringEntity.SlotParameters.MinChargeLength + 0.000001)
         If (c > 0) Then
-            a = System.Math.Min(a, b.getProjectionComponentOf(ydn.Ring.Slot.Decks(c - 1).Collar))
+            a = System.Math.Min(a, b.getProjectionComponentOf(_ringEntity.Ring.Slot.Decks(c - 1).Collar))
         End If
-        yeo.ToeParameter = -CType(ydn.Ring.Slot.Coordinates, Plane3).signedDistanceTo(b.getPointAt(a))
+        _selectedSlotDeck.ToeParameter = -CType(_ringEntity.Ring.Slot.Coordinates, Plane3).signedDistanceTo(b.getPointAt(a))
     End Sub
 
 
     Private Sub yhc(ByVal a As ActionType, ByVal b As Point)
-        If Not (a = HoleLayoutControl.ActionType.DraggingSlotToe) Or ydn.Ring.Slot.ContainsLockedHoles Then Return
+        If Not (a = HoleLayoutControl.ActionType.DraggingSlotToe) Or _ringEntity.Ring.Slot.ContainsLockedHoles Then Return
         Try
-            Dim c As System.Drawing.PointF = ydi.screenTo2DModel(b.X, b.Y)
-            Dim val As VectorF = VectorF.FromDifferenceOf(c, ydo)
-            Dim plane As Plane3 = ydn.Ring.plane
-            Dim point3 As Point3 = plane.project(ydi.Model2DToWorld(c))
-            Dim line As New Line(ydp, point3)
+            Dim c As System.Drawing.PointF = _renderer.screenTo2DModel(b.X, b.Y)
+            Dim val As VectorF = VectorF.FromDifferenceOf(c, _start)
+            Dim plane As Plane3 = _ringEntity.Ring.plane
+            Dim point3 As Point3 = plane.project(_renderer.Model2DToWorld(c))
+            Dim line As New Line(_startWorld, point3)
             Dim coords As CoordinatePlane3 = Nothing
             Dim positiveComponents As SortedSet(Of Double) = Nothing
-            If ydn.UsePivotingRegionAsDrift Then
-                positiveComponents = LineSegment.getPositiveComponents(line, ydn.PivotingRegion.PlacementBoundary(plane).GetSegments(), False, 0.00001)
+            If _ringEntity.UsePivotingRegionAsDrift Then
+                positiveComponents = LineSegment.getPositiveComponents(line, _ringEntity.PivotingRegion.PlacementBoundary(plane).GetSegments(), False, 0.00001)
             Else
                 ' VoidSegments is read right after, so the slice must be generated for this plane
                 ' first.
-                ydn.RingSet.RingGenerator.GenerateSlice(plane)
-                positiveComponents = LineSegment.getPositiveComponents(line, ydn.RingSet.RingGenerator.VoidSegments, False, 0.00001)
+                _ringEntity.RingSet.RingGenerator.GenerateSlice(plane)
+                positiveComponents = LineSegment.getPositiveComponents(line, _ringEntity.RingSet.RingGenerator.VoidSegments, False, 0.00001)
             End If
             ' With no void crossing, the error is recorded and the existing slot is kept.
             If positiveComponents Is Nothing OrElse positiveComponents.Count <= 0 Then
-                ydn.ErrorData = New UUBase.RingGeneration.DrillingException(UI_Strings.str_No_void_components_found)
+                _ringEntity.ErrorData = New UUBase.RingGeneration.DrillingException(UI_Strings.str_No_void_components_found)
                 Return
             End If
             ' The first positive component is the nearest boundary crossing beyond the drag start.
@@ -199,34 +187,34 @@ Partial Public Class HoleLayoutControl
             ' The cursor's distance past that crossing becomes the slot hole length.
             Dim num As Double = point3.distanceTo(point)
             Dim vector As Vector3 = line.Direction.crossProduct(plane.normal).norm()
-            coords = New UUBase.Common.Math.Geometry.CoordinatePlane3(ydp, vector, plane.normal)
-            Dim slot As New Slot(coords, ydn.SlotParameters.SlotPattern.Id) With {
-                .Boundary = ydn.SlotParameters.SlotPattern.Boundary
+            coords = New UUBase.Common.Math.Geometry.CoordinatePlane3(_startWorld, vector, plane.normal)
+            Dim slot As New Slot(coords, _ringEntity.SlotParameters.SlotPattern.Id) With {
+                .Boundary = _ringEntity.SlotParameters.SlotPattern.Boundary
             }
-            If _ringSet.SlotModule.DrillSlotHolesToLength(slot, num, ydn.SlotParameters, ydn.Azimuth, If(ydn.PivotingRegionIsManual, ydn.PivotingRegion, Nothing), ydn.UsePivotingRegionAsDrift, True) Then
+            If _ringSet.SlotModule.DrillSlotHolesToLength(slot, num, _ringEntity.SlotParameters, _ringEntity.Azimuth, If(_ringEntity.PivotingRegionIsManual, _ringEntity.PivotingRegion, Nothing), _ringEntity.UsePivotingRegionAsDrift, True) Then
                 ' The replacement slot keeps the old slot's index.
-                slot.Index = ydn.Ring.Slot.Index
-                ydn.Ring.Slot = slot
+                slot.Index = _ringEntity.Ring.Slot.Index
+                _ringEntity.Ring.Slot = slot
                 ' A slot that drills with an error still replaces the old one; the error is only
                 ' reported.
                 If Not String.IsNullOrEmpty(slot.ErrorData) Then
-                    ydn.ErrorData = New UUBase.RingGeneration.DrillingException(slot.ErrorData)
+                    _ringEntity.ErrorData = New UUBase.RingGeneration.DrillingException(slot.ErrorData)
                 End If
-                ydn.SlotManuallyChanged()
+                _ringEntity.SlotManuallyChanged()
             End If
         Catch ex As UUBase.RingGeneration.DrillingException
         End Try
     End Sub
 
     Private Sub yhd(ByVal a As ActionType, ByVal b As Point)
-        If Not (a = HoleLayoutControl.ActionType.DraggingSlotCollar OrElse a = ActionType.DraggingSlotToe) Or ydn.Ring.Slot.ContainsLockedHoles Then Return
+        If Not (a = HoleLayoutControl.ActionType.DraggingSlotCollar OrElse a = ActionType.DraggingSlotToe) Or _ringEntity.Ring.Slot.ContainsLockedHoles Then Return
         Try
-            Dim val As UUBase.Common.Math.Geometry.VectorF = UUBase.Common.Math.Geometry.VectorF.FromDifferenceOf(ydi.screenTo2DModel(b.X, b.Y), ydo)
-            Dim plane As Plane3 = ydn.Ring.plane
-            Dim point3 As Point3 = plane.project(ydi.Model2DToWorld(ydo + val))
-            Dim line As New Line(point3, ydp)
+            Dim val As UUBase.Common.Math.Geometry.VectorF = UUBase.Common.Math.Geometry.VectorF.FromDifferenceOf(_renderer.screenTo2DModel(b.X, b.Y), _start)
+            Dim plane As Plane3 = _ringEntity.Ring.plane
+            Dim point3 As Point3 = plane.project(_renderer.Model2DToWorld(_start + val))
+            Dim line As New Line(point3, _startWorld)
             Dim coords As CoordinatePlane3 = Nothing
-            Dim pivotingRegion As PivotingRegion2 = ydn.PivotingRegion
+            Dim pivotingRegion As PivotingRegion2 = _ringEntity.PivotingRegion
             If Not (pivotingRegion Is Nothing) Then
                 ' Dragging the collar moves the slot origin to the nearest pivot; dragging the toe
                 ' keeps the origin at the drag start.
@@ -236,22 +224,22 @@ Partial Public Class HoleLayoutControl
                     coords = New UUBase.Common.Math.Geometry.CoordinatePlane3(point, vector, (-1 * plane.normal))
                 Else
                     Dim vector2 As Vector3 = line.Direction.crossProduct(plane.normal).norm()
-                    coords = New UUBase.Common.Math.Geometry.CoordinatePlane3(ydp, vector2, (-1 * plane.normal))
+                    coords = New UUBase.Common.Math.Geometry.CoordinatePlane3(_startWorld, vector2, (-1 * plane.normal))
                 End If
-                Dim slot As New Slot(coords, ydn.SlotParameters.SlotPattern.Id) With {
-                    .Boundary = ydn.SlotParameters.SlotPattern.Boundary
+                Dim slot As New Slot(coords, _ringEntity.SlotParameters.SlotPattern.Id) With {
+                    .Boundary = _ringEntity.SlotParameters.SlotPattern.Boundary
                 }
-                If _ringSet.SlotModule.DrillSlotHoles(slot, ydn.SlotParameters, ydn.Azimuth, If(ydn.PivotingRegionIsManual, ydn.PivotingRegion, Nothing), ydn.UsePivotingRegionAsDrift, If(_global?.Theme IsNot Nothing, _global.Theme.IgnoreDrillRegionForSlotPlacement, False)) Then
-                    slot.Index = ydn.Ring.Slot.Index
-                    ydn.Ring.Slot = slot
+                If _ringSet.SlotModule.DrillSlotHoles(slot, _ringEntity.SlotParameters, _ringEntity.Azimuth, If(_ringEntity.PivotingRegionIsManual, _ringEntity.PivotingRegion, Nothing), _ringEntity.UsePivotingRegionAsDrift, If(_global?.Theme IsNot Nothing, _global.Theme.IgnoreDrillRegionForSlotPlacement, False)) Then
+                    slot.Index = _ringEntity.Ring.Slot.Index
+                    _ringEntity.Ring.Slot = slot
                     If Not String.IsNullOrEmpty(slot.ErrorData) Then
-                        ydn.ErrorData = New UUBase.RingGeneration.DrillingException(slot.ErrorData)
+                        _ringEntity.ErrorData = New UUBase.RingGeneration.DrillingException(slot.ErrorData)
                     End If
-                    ydn.SlotManuallyChanged()
+                    _ringEntity.SlotManuallyChanged()
                 End If
             Else
                 MessageBox.Show(UI_Strings.str_The_pivoting_region_is_unavailable, UI_Strings.str_Aegis_Move_Slot)
-                ygk(ActionType.None)
+                CurrentAction = ActionType.None
                 Return
             End If
         Catch ex As UUBase.RingGeneration.DrillingException
@@ -261,16 +249,16 @@ Partial Public Class HoleLayoutControl
 
     Private Sub yhe(ByVal a As ActionType, ByVal b As Point)
         If a = ActionType.DraggingDrillRange OrElse a = ActionType.DraggingDrillRangeControlPoint Then
-            Dim val As VectorF = VectorF.FromDifferenceOf(ydi.screenTo2DModel(b.X, b.Y), ydo)
-            Dim val2 As Vector3 = ydi.Model2DToWorld(val)
+            Dim val As VectorF = VectorF.FromDifferenceOf(_renderer.screenTo2DModel(b.X, b.Y), _start)
+            Dim val2 As Vector3 = _renderer.Model2DToWorld(val)
             If a = ActionType.DraggingDrillRange Then
-                ' The delta is applied to the region saved at drag start (yee), not the current
+                ' The delta is applied to the region saved at drag start (_originalRegion), not the current
                 ' one, so moves do not accumulate.
-                ydn.PivotingRegion = yee.Translate(val2)
+                _ringEntity.PivotingRegion = _originalRegion.Translate(val2)
             Else
-                ydn.PivotingRegion = yee.MoveControlPoint(yed, val2)
+                _ringEntity.PivotingRegion = _originalRegion.MoveControlPoint(_indexOfGlyph, val2)
             End If
-            _ringSet.ReDrill(ydn, Nothing, True, False)
+            _ringSet.ReDrill(_ringEntity, Nothing, True, False)
         End If
     End Sub
 

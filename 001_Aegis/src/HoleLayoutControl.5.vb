@@ -26,9 +26,7 @@ Partial Public Class HoleLayoutControl
     Inherits StopeSectionControl2
 
 #Region "Properties"
-    Private _renderer2D As RingRenderer2D
     Private _holePoint As PrimingPoint
-    Private _calmeZo As RingEntity
     Private _start As PointF
     Private _startWorld As Point3
     Private _holeLayoutContextMenu As HoleLayoutContextMenu
@@ -50,11 +48,11 @@ Partial Public Class HoleLayoutControl
         ' point instead.
         If _drillingRangeSelected Then
             'Start dragging a drill range control point.
-            SetCurrentAction(ActionType.DraggingDrillRangeControlPoint)
+            CurrentAction = ActionType.DraggingDrillRangeControlPoint
             ' Array.IndexOf returns -1 when the hot glyph is not in _glyphs.
             _indexOfGlyph = Array.IndexOf(_glyphs, _hotGlyph)
             ' A copy of the region as it was before the drag.
-            _originalRegion = _calmeZo.PivotingRegion.Clone()
+            _originalRegion = _ringEntity.PivotingRegion.Clone()
             Return
         End If
 
@@ -62,20 +60,20 @@ Partial Public Class HoleLayoutControl
             If _slotSelected Then
                 'If slot selected then holes cannot be selected.
                 'We only find the closest part of the slot - i.e. do not apply any fuzz here.
-                If start3D.distanceTo(_calmeZo.Ring.Slot.Coordinates.origin) < start3D.distanceTo(_calmeZo.Ring.Slot.Toe) Then
+                If start3D.distanceTo(_ringEntity.Ring.Slot.Coordinates.origin) < start3D.distanceTo(_ringEntity.Ring.Slot.Toe) Then
                     'Start dragging slot collar
-                    SetCurrentAction(ActionType.DraggingSlotCollar)
+                    CurrentAction = ActionType.DraggingSlotCollar
                     ' While a slot is dragged, _startWorld holds the end that stays fixed.
-                    _startWorld = _calmeZo.Ring.Slot.Toe
+                    _startWorld = _ringEntity.Ring.Slot.Toe
                 Else
-                    SetCurrentAction(ActionType.DraggingSlotToe)
-                    _startWorld = _calmeZo.Ring.Slot.Coordinates.origin
+                    CurrentAction = ActionType.DraggingSlotToe
+                    _startWorld = _ringEntity.Ring.Slot.Coordinates.origin
                 End If
             Else
-                If _calmeZo IsNot Nothing AndAlso _calmeZo.PivotingRegion IsNot Nothing AndAlso _selectedHole IsNot Nothing Then
+                If _ringEntity IsNot Nothing AndAlso _ringEntity.PivotingRegion IsNot Nothing AndAlso _selectedHole IsNot Nothing Then
                     ' Uses the stored pivot when the hole has one, otherwise derives one from the
                     ' ring.
-                    Dim pivot = If(_selectedHole.PivotPoint IsNot Nothing, _selectedHole.PivotPoint, _calmeZo.FindPivot(_selectedHole))
+                    Dim pivot = If(_selectedHole.PivotPoint IsNot Nothing, _selectedHole.PivotPoint, _ringEntity.FindPivot(_selectedHole))
                     Dim pivotDist = start3D.distanceTo(pivot)
 
                     Dim bottomDist = start3D.distanceTo(_selectedHole.Toe)
@@ -86,13 +84,13 @@ Partial Public Class HoleLayoutControl
                     ' Picks the nearest of the pivot, the toe and the midpoint. Any tie falls
                     ' through to the middle drag.
                     If pivotDist < bottomDist AndAlso pivotDist < polyDist Then
-                        SetCurrentAction(ActionType.DraggingHolePivot)
+                        CurrentAction = ActionType.DraggingHolePivot
                         _startWorld = _selectedHole.Toe
                     ElseIf bottomDist < pivotDist AndAlso bottomDist < polyDist Then
                         _startWorld = pivot
-                        SetCurrentAction(ActionType.DraggingHoleEnd)
+                        CurrentAction = ActionType.DraggingHoleEnd
                     Else
-                        SetCurrentAction(ActionType.DraggingHoleMiddle)
+                        CurrentAction = ActionType.DraggingHoleMiddle
                         _startWorld = pivot
                     End If
                 End If
@@ -102,30 +100,30 @@ Partial Public Class HoleLayoutControl
                 ' For charges and decks, _startWorld holds the end being dragged. Ties go to the
                 ' toe.
                 If start3D.distanceTo(_selectedCharge.collar) < start3D.distanceTo(_selectedCharge.toe) Then
-                    SetCurrentAction(ActionType.DraggingChargeCollar)
+                    CurrentAction = ActionType.DraggingChargeCollar
                     _startWorld = _selectedCharge.collar
                 Else
-                    SetCurrentAction(ActionType.DraggingChargeToe)
+                    CurrentAction = ActionType.DraggingChargeToe
                     _startWorld = _selectedCharge.toe
                 End If
             ElseIf _selectedSlotDeck IsNot Nothing Then
                 If start3D.distanceTo(_selectedSlotDeck.Collar) < start3D.distanceTo(_selectedSlotDeck.Toe) Then
-                    SetCurrentAction(ActionType.DraggingSlotDeckCollar)
+                    CurrentAction = ActionType.DraggingSlotDeckCollar
                     _startWorld = _selectedSlotDeck.Collar
                 Else
-                    SetCurrentAction(ActionType.DraggingSlotDeckToe)
+                    CurrentAction = ActionType.DraggingSlotDeckToe
                     _startWorld = _selectedSlotDeck.Toe
                 End If
             End If
         ElseIf _selectionMode = SelectionType.Primers Then
-            _holePoint = _renderer2D.GetPrimerNearest(screenPos.X, screenPos.Y)
+            _holePoint = _renderer.GetPrimerNearest(screenPos.X, screenPos.Y)
             ' A primer can be dragged only when it has both a charge and a hole. Otherwise any
             ' running action is cleared.
             If _holePoint IsNot Nothing AndAlso _holePoint.Charge IsNot Nothing AndAlso _holePoint.Charge.Hole IsNot Nothing Then
-                SetCurrentAction(ActionType.DraggingPrimer)
+                CurrentAction = ActionType.DraggingPrimer
                 _startWorld = _holePoint.Position
             Else
-                SetCurrentAction(ActionType.None)
+                CurrentAction = ActionType.None
             End If
         End If
     End Sub
@@ -135,34 +133,33 @@ Partial Public Class HoleLayoutControl
         ' Reset on every press, so the click guard in OnMouseClick only counts movement from this
         ' press onward.
         _mouseDown = False
-        If _renderer2D Is Nothing OrElse _viewport Is Nothing Then Return
+        If _renderer Is Nothing OrElse _viewport Is Nothing Then Return
 
         Select Case e.Button
             Case MouseButtons.Middle
-                _start = _renderer2D.screenTo2DModel(e.X, e.Y)
-                SetCurrentAction(ActionType.DraggingView)
+                _start = _renderer.screenTo2DModel(e.X, e.Y)
+                CurrentAction = ActionType.DraggingView
                 ' The viewport as it was before the drag.
                 _originalViewport = _viewport.Clone()
             Case MouseButtons.Left
-                _start = _renderer2D.screenTo2DModel(e.X, e.Y)
+                _start = _renderer.screenTo2DModel(e.X, e.Y)
                 _originalViewport = _viewport.Clone()
                 If _hotGlyph IsNot Nothing Then
-                    Dim start3D = _calmeZo.Ring.plane.project(_renderer2D.Model2DToWorld(_start))
+                    Dim start3D = _ringEntity.Ring.plane.project(_renderer.Model2DToWorld(_start))
 
-                    ' A hot glyph whose Item3 is an Integer is a drill range control point, and
-                    ' the integer is its index.
+                    ' A hot glyph whose Item3 is an Integer is a drilling handle (drill direction,
+                    ' interval edge or sweep angle), and the integer is its index.
                     If TypeOf _hotGlyph.Item3 Is Integer Then
-                        'Start dragging a drill range control point.
-                        DraggingDrillRangeControlPoint(DirectCast(_hotGlyph.Item3, Integer))
+                        StartHandleDrag(DirectCast(_hotGlyph.Item3, Integer))
                     Else
                         HandleHoleMouseDown(e.Location, start3D)
                     End If
-                ElseIf _calmeZo.PivotingRegionIsManual And _calmeZo.PivotingRegion IsNot Nothing And _calmeZo.Dump = 0 Then
-                    _originalRegion = _calmeZo.PivotingRegion.Clone()
-                    Dim driillingRange As New PathF(_renderer2D.To2d(_calmeZo.PivotingRegion.PlacementBoundary().points).Reverse())
-                    Dim position = _renderer2D.screenTo2DModel(e.X, e.Y)
+                ElseIf _ringEntity.PivotingRegionIsManual And _ringEntity.PivotingRegion IsNot Nothing And _ringEntity.Dump = 0 Then
+                    _originalRegion = _ringEntity.PivotingRegion.Clone()
+                    Dim driillingRange As New PathF(Enumerable.Reverse(_renderer.To2d(_ringEntity.PivotingRegion.PlacementBoundary().points)))
+                    Dim position = _renderer.screenTo2DModel(e.X, e.Y)
                     If driillingRange.ContainsPoint(position) Then
-                        SetCurrentAction(ActionType.DraggingDrillRange)
+                        CurrentAction = ActionType.DraggingDrillRange
                         DrillingRangeSelected = True
                     End If
                 End If
@@ -171,17 +168,17 @@ Partial Public Class HoleLayoutControl
 
     Private Sub HandleHoleMouseClick(screenPos As Point, start3D As Point3, mouseButton As MouseButtons)
         ' The slot is tested first, so a click on the slot never selects a hole under it.
-        If _renderer2D.PointInSlot(screenPos.X, screenPos.Y) Then
+        If _renderer.PointInSlot(screenPos.X, screenPos.Y) Then
             'Select the slot.
             SlotSelected = True
             If ContextMenuRequested(mouseButton) Then
                 ' True marks the menu as opened for an item that is already selected.
-                _holeLayoutContextMenu = New HoleLayoutContextMenu(_ringSet.SelectedRing, _calmeZo.Ring.Slot, start3D, True, AllowEdit)
+                _holeLayoutContextMenu = New HoleLayoutContextMenu(_ringSet.SelectedRing, _ringEntity.Ring.Slot, start3D, True, AllowEdit)
             End If
         Else
             SlotSelected = False
 
-            SelectedHole = _renderer2D.GetHoleNearest(screenPos.X, screenPos.Y)
+            SelectedHole = _renderer.GetHoleNearest(screenPos.X, screenPos.Y)
             If _selectedHole IsNot Nothing Then
                 If ContextMenuRequested(mouseButton) Then
                     _holeLayoutContextMenu = New HoleLayoutContextMenu(_ringSet.SelectedRing, _selectedHole, start3D, True, AllowEdit)
@@ -193,10 +190,10 @@ Partial Public Class HoleLayoutControl
     Private Sub HandleChargeMouseClick(screenPos As Point, start3D As Point3, mouseButton As MouseButtons)
         ' A deck under the cursor wins over charges, and in that case SelectedCharge is left
         ' unchanged.
-        Dim deck As SlotDeck = _renderer2D.GetDeckContaining(screenPos.X, screenPos.Y)
+        Dim deck As SlotDeck = _renderer.GetDeckContaining(screenPos.X, screenPos.Y)
         If deck Is Nothing Then
             SelectedSlotDeck = Nothing
-            SelectedCharge = _renderer2D.GetChargeNearest(screenPos.X, screenPos.Y)
+            SelectedCharge = _renderer.GetChargeNearest(screenPos.X, screenPos.Y)
         Else
             SelectedSlotDeck = deck
         End If
@@ -211,13 +208,13 @@ Partial Public Class HoleLayoutControl
                 Dim x = _selectedCharge.Hole.getProjectionComponent(start3D)
                 ' Both minimums fall back to 1.0 when the ring has no loading parameters.
                 Dim minimumInertLength = 1.0
-                If _calmeZo.LoadingParameters IsNot Nothing Then
-                    minimumInertLength = _calmeZo.LoadingParameters.MinimumInertDeckLength
+                If _ringEntity.LoadingParameters IsNot Nothing Then
+                    minimumInertLength = _ringEntity.LoadingParameters.MinimumInertDeckLength
                 End If
 
                 Dim minimumChargeLength = 1.0
-                If _calmeZo.LoadingParameters IsNot Nothing Then
-                    minimumChargeLength = _calmeZo.LoadingParameters.MinChargeLength
+                If _ringEntity.LoadingParameters IsNot Nothing Then
+                    minimumChargeLength = _ringEntity.LoadingParameters.MinChargeLength
                 End If
 
                 ' Worked example: collar at 0, toe at 10, click at 6, both minimums 1.0, so newX1
@@ -231,21 +228,21 @@ Partial Public Class HoleLayoutControl
                 ' qualifies, the charge keeps just that side. If neither qualifies, the whole
                 ' charge is removed.
                 If newX1 - x1 > minimumChargeLength Then
-                    _selectedCharge.To = _selectedCharge.Hole.getCompInHole(newX1)
+                    _selectedCharge.To = newX1
                     If x2 - newX2 > minimumChargeLength Then
-                        newCharge.From = _selectedCharge.Hole.getCompInHole(newX2)
-                        Dim indexOfSelectedCharge = CType(_selectedCharge.Hole.Charges, Collection(Of Charge)).IndexOf(_selectedCharge)
+                        newCharge.From = newX2
+                        Dim indexOfSelectedCharge = CType(_selectedCharge.Hole.Charges, System.Collections.ObjectModel.Collection(Of Charge)).IndexOf(_selectedCharge)
 
                         ' The clone goes in at the selected charge's old index, so it sits before
                         ' the shortened charge in the list. CType throws if Charges is not a
-                        ' Collection(Of Charge).
-                        CType(_selectedCharge.Hole.Charges, Collection(Of Charge)).Insert(indexOfSelectedCharge,
+                        ' System.Collections.ObjectModel.Collection(Of Charge).
+                        CType(_selectedCharge.Hole.Charges, System.Collections.ObjectModel.Collection(Of Charge)).Insert(indexOfSelectedCharge,
                                                                                           newCharge)
                     End If
                 ElseIf x2 - newX2 > minimumChargeLength Then
-                    _selectedCharge.From = _selectedCharge.Hole.getCompInHole(newX2)
+                    _selectedCharge.From = newX2
                 Else
-                    CType(_selectedCharge.Hole.Charges, Collection(Of Charge)).Remove(_selectedCharge)
+                    CType(_selectedCharge.Hole.Charges, System.Collections.ObjectModel.Collection(Of Charge)).Remove(_selectedCharge)
                 End If
                 Dim chargesToRemovePrimingPoints As Charge() = {_selectedCharge, newCharge}
                 For Each currentCharge In chargesToRemovePrimingPoints
@@ -254,7 +251,7 @@ Partial Public Class HoleLayoutControl
                         chargeLength = currentCharge.length
                         ' chargeLength is read once before the lambda. Only priming points in the
                         ' first half of each piece are kept.
-                        currentCharge.primingPoints.RemoveAll(Function(pp) chargeLength / 2 < pp.position)
+                        currentCharge.primingPoints.RemoveAll(Function(pp) chargeLength / 2 < pp.relativePosition)
 
                         ' Each remaining piece always ends up with at least one priming point,
                         ' placed at position 0.
@@ -265,12 +262,12 @@ Partial Public Class HoleLayoutControl
                     End If
                 Next
                 newCharge.BlastId = blastID
-                _calmeZo.ChargesManuallyChanged(_selectedCharge, newCharge)
+                _ringEntity.ChargesManuallyChanged({_selectedCharge, newCharge})
                 ' Clears the selection after a split so no later action targets the old charge.
                 SelectedCharge = Nothing
             End If
         ElseIf _selectedCharge Is Nothing AndAlso _selectedSlotDeck Is Nothing Then
-            Dim nearestHole = _renderer2D.GetHoleNearest(screenPos.X, screenPos.Y)
+            Dim nearestHole = _renderer.GetHoleNearest(screenPos.X, screenPos.Y)
             If nearestHole IsNot Nothing Then
                 If mouseButton = MouseButtons.Left Then
                     SelectedHole = nearestHole
@@ -278,14 +275,14 @@ Partial Public Class HoleLayoutControl
                     If ContextMenuRequested(mouseButton) Then
                         ' Highlights the hole the menu acts on without selecting it. False marks
                         ' the item as not selected.
-                        _renderer2D.HotHole = nearestHole
+                        _renderer.HotHole = nearestHole
                         Invalidate()
                         _holeLayoutContextMenu = New HoleLayoutContextMenu(_ringSet.SelectedRing, nearestHole, start3D, False, AllowEdit)
                     End If
                 End If
             End If
         ElseIf _selectedSlotDeck IsNot Nothing AndAlso ContextMenuRequested(mouseButton) Then
-            _holeLayoutContextMenu = New HoleLayoutContextMenu(_calmeZo, _selectedSlotDeck, start3D, True, AllowEdit)
+            _holeLayoutContextMenu = New HoleLayoutContextMenu(_ringEntity, _selectedSlotDeck, start3D, True, AllowEdit)
         ElseIf ContextMenuRequested(mouseButton) Then
             _holeLayoutContextMenu = New HoleLayoutContextMenu(_ringSet.SelectedRing, _selectedCharge, start3D, True, AllowEdit)
         End If
@@ -293,15 +290,15 @@ Partial Public Class HoleLayoutControl
 
     Private Sub HandlePrimerMouseClick(screenPos As Point, start3D As Point3, mouseButton As MouseButtons)
         ' Search order: nearest primer first, then nearest charge, then nearest hole.
-        SelectedPrimer = _renderer2D.GetPrimerNearest(screenPos.X, screenPos.Y)
+        SelectedPrimer = _renderer.GetPrimerNearest(screenPos.X, screenPos.Y)
         If _selectedPrimer Is Nothing Then
-            Dim nearestCharge = _renderer2D.GetChargeNearest(screenPos.X, screenPos.Y)
+            Dim nearestCharge = _renderer.GetChargeNearest(screenPos.X, screenPos.Y)
             If nearestCharge IsNot Nothing Then
                 If mouseButton = MouseButtons.Left Then
                     SelectedCharge = nearestCharge
                 Else
                     If ContextMenuRequested(mouseButton) Then
-                        _renderer2D.HotCharge = nearestCharge
+                        _renderer.HotCharge = nearestCharge
                         Invalidate()
                         _holeLayoutContextMenu = New HoleLayoutContextMenu(_ringSet.SelectedRing, nearestCharge, start3D, False, AllowEdit)
                     End If
@@ -309,13 +306,13 @@ Partial Public Class HoleLayoutControl
                 Return
             End If
 
-            Dim nearestHole = _renderer2D.GetHoleNearest(screenPos.X, screenPos.Y)
+            Dim nearestHole = _renderer.GetHoleNearest(screenPos.X, screenPos.Y)
             If nearestHole IsNot Nothing Then
                 If mouseButton = MouseButtons.Left Then
                     SelectedHole = nearestHole
                 Else
                     If ContextMenuRequested(mouseButton) Then
-                        _renderer2D.HotHole = nearestHole
+                        _renderer.HotHole = nearestHole
                         Invalidate()
                         _holeLayoutContextMenu = New HoleLayoutContextMenu(_ringSet.SelectedRing, nearestHole, start3D, False, AllowEdit)
                     End If
@@ -341,11 +338,11 @@ Partial Public Class HoleLayoutControl
     Protected Overrides Sub OnMouseClick(e As MouseEventArgs)
         ' Unhooks NewHole from the previous menu before a new menu can replace it.
         If _holeLayoutContextMenu IsNot Nothing Then
-            RemoveHandler _holeLayoutContextMenu.NewHole, AddressOf HoleLayoutContextMenu_NewHole
+            RemoveHandler _holeLayoutContextMenu.NewHole, AddressOf AddDrillHole
         End If
         ' A click that arrives while an action is running and _mouseDown is set ends here, with no
         ' selection or menu.
-        If GetCurrentAction() <> ActionType.None AndAlso _mouseDown Then Return
+        If CurrentAction <> ActionType.None AndAlso _mouseDown Then Return
 
         ' Read before the base call so it holds the state at the time of the click. A right click
         ' made while measuring ends here without a menu.
@@ -355,15 +352,15 @@ Partial Public Class HoleLayoutControl
 
         ' Cleared so only a menu built by this click is shown.
         _holeLayoutContextMenu = Nothing
-        If _renderer2D Is Nothing OrElse _calmeZo Is Nothing Then Return
+        If _renderer Is Nothing OrElse _ringEntity Is Nothing Then Return
 
-        Dim plane = _calmeZo.getPlane()
+        Dim plane = _ringEntity.getPlane()
 
-        Dim point2D = _renderer2D.screenTo2DModel(e.X, e.Y)
+        Dim point2D = _renderer.screenTo2DModel(e.X, e.Y)
         ' Both the 2D point and the plane are needed below. Without a plane, the click is ignored.
         If plane Is Nothing Then Return
 
-        Dim start3D = plane.project(_renderer2D.Model2DToWorld(point2D))
+        Dim start3D = plane.project(_renderer.Model2DToWorld(point2D))
 
         HandleMouseClick(e.Location, start3D, e.Button)
 
@@ -382,27 +379,27 @@ Partial Public Class HoleLayoutControl
             HotObject = Nothing
             AddHandler _holeLayoutContextMenu.MoveRings, AddressOf HoleLayoutContextMenu_MoveRings
             AddHandler _holeLayoutContextMenu.ReDrillRing, AddressOf HoleLayoutContextMenu_ReDrillRing
-            AddHandler _holeLayoutContextMenu.NewHole, AddressOf HoleLayoutContextMenu_NewHole
-            AddHandler _holeLayoutContextMenu.AddNewPrimingPoint, AddressOf HoleLayoutContextMenu_AddNewPrimingPoint
-            AddHandler _holeLayoutContextMenu.AddNewCharge, AddressOf HoleLayoutContextMenu_AddNewCharge
-            AddHandler _holeLayoutContextMenu.CopyHoles, AddressOf HoleLayoutContextMenu_CopyHoles
-            AddHandler _holeLayoutContextMenu.AddSlot, AddressOf HoleLayoutContextMenu_AddSlot
-            AddHandler _holeLayoutContextMenu.NewOrEditSlotPattern, AddressOf HoleLayoutContextMenu_NewOrEditSlotPattern
-            AddHandler _holeLayoutContextMenu.MoreParametersActivated, AddressOf HoleLayoutContextMenu_MoreParametersActivated
-            AddHandler _holeLayoutContextMenu.ExtendContractHoles, AddressOf HoleLayoutContextMenu_ExtendContractHoles
-            AddHandler _holeLayoutContextMenu.DeleteMultipleHoles, AddressOf HoleLayoutContextMenu_DeleteMultipleHoles
-            AddHandler _holeLayoutContextMenu.DeleteMultipleCharges, AddressOf HoleLayoutContextMenu_DeleteMultipleCharges
-            AddHandler _holeLayoutContextMenu.SplitChargeActivated, AddressOf HoleLayoutContextMenu_SplitChargeActivated
-            AddHandler _holeLayoutContextMenu.IsoSurfaceRing, AddressOf HoleLayoutContextMenu_IsoSurfaceRing
-            AddHandler _holeLayoutContextMenu.SlotExploded, AddressOf HoleLayoutContextMenu_SlotExploded
+            AddHandler _holeLayoutContextMenu.NewHole, AddressOf AddDrillHole
+            AddHandler _holeLayoutContextMenu.AddNewPrimingPoint, AddressOf ChargeAddPrimer
+            AddHandler _holeLayoutContextMenu.AddNewCharge, AddressOf AddCharge
+            AddHandler _holeLayoutContextMenu.CopyHoles, AddressOf HoleLayoutCopyActiveRingHandler
+            AddHandler _holeLayoutContextMenu.AddSlot, AddressOf HandleNewSlot
+            AddHandler _holeLayoutContextMenu.NewOrEditSlotPattern, AddressOf HoleLayoutNewSlotPatternHandler
+            AddHandler _holeLayoutContextMenu.MoreParametersActivated, AddressOf HoleLayoutChangeHoleDrillingParameters
+            AddHandler _holeLayoutContextMenu.ExtendContractHoles, AddressOf HoleLayoutExtendContractHolesHandler
+            AddHandler _holeLayoutContextMenu.DeleteMultipleHoles, AddressOf HoleLayoutDeleteHoleHandler
+            AddHandler _holeLayoutContextMenu.DeleteMultipleCharges, AddressOf HoleLayoutDeleteChargeHandler
+            AddHandler _holeLayoutContextMenu.SplitChargeActivated, AddressOf AddChargeSplit
+            AddHandler _holeLayoutContextMenu.IsoSurfaceRing, AddressOf HoleLayoutIsosurfaceRingsHandler
+            AddHandler _holeLayoutContextMenu.SlotExploded, AddressOf ExplodeSlotCommand
             PopupContextMenu(_holeLayoutContextMenu, e.Location)
         End If
 
         ' A click inside the boundary selects the drilling range and a click outside clears it.
         ' The points are reversed the same way as in OnMouseDown, so both hit tests agree.
-        If _calmeZo.PivotingRegionIsManual AndAlso _calmeZo.PivotingRegion IsNot Nothing AndAlso _calmeZo.Dump = 0 Then
-            Dim boundary2D = _renderer2D.To2d(_calmeZo.PivotingRegion.PlacementBoundary().points)
-            Dim drillingRange As New PathF(boundary2D.Reverse())
+        If _ringEntity.PivotingRegionIsManual AndAlso _ringEntity.PivotingRegion IsNot Nothing AndAlso _ringEntity.Dump = 0 Then
+            Dim boundary2D = _renderer.To2d(_ringEntity.PivotingRegion.PlacementBoundary().points)
+            Dim drillingRange As New PathF(Enumerable.Reverse(boundary2D))
             DrillingRangeSelected = drillingRange.ContainsPoint(point2D)
         End If
     End Sub
@@ -441,26 +438,26 @@ Partial Public Class HoleLayoutControl
             Select Case SelectionMode
                 Case SelectionType.Holes
                     If _selectedHole IsNot Nothing Then
-                        DeleteSelected(_calmeZo, _selectedHole)
+                        DeleteHole(_ringEntity, _selectedHole)
                     End If
                     ' When a hole and the slot are both selected, both are deleted.
-                    If _slotSelected Then DeleteSlot(_calmeZo)
+                    If _slotSelected Then DeleteSlot(_ringEntity)
                 Case SelectionType.Charges
                     If _selectedCharge IsNot Nothing Then
-                        DeleteCharge(_calmeZo, _selectedCharge)
+                        DeleteCharge(_ringEntity, _selectedCharge)
                     End If
                     If _selectedSlotDeck IsNot Nothing Then
-                        DeleteSlotDeck(_calmeZo, _selectedSlotDeck)
+                        DeleteSlotDeck(_ringEntity, _selectedSlotDeck)
                     End If
                 Case SelectionType.Primers
                     If _selectedPrimer IsNot Nothing Then
-                        DeletePrime(_calmeZo, _selectedPrimer)
+                        DeletePrimer(_ringEntity, _selectedPrimer)
                     End If
             End Select
         ElseIf e.KeyCode = Keys.F12 Then
             ' The dialog opens only when the project has an active scenario and ring set.
-            If _calmeZo Is Nothing OrElse _global.ActiveProject Is Nothing OrElse _global.ActiveProject.ActiveScenario Is Nothing OrElse _global.ActiveProject.ActiveScenario.ActiveRingSet Is Nothing Then Return
-            Using adjustContollarToeSpacing As New AdjustManualCollarToeSpacing(_global, _calmeZo)
+            If _ringEntity Is Nothing OrElse _global.ActiveProject Is Nothing OrElse _global.ActiveProject.ActiveScenario Is Nothing OrElse _global.ActiveProject.ActiveScenario.ActiveRingSet Is Nothing Then Return
+            Using adjustContollarToeSpacing As New AdjustManualCollarToeSpacing(_global, _ringEntity)
                 adjustContollarToeSpacing.ShowDialog(Me)
             End Using
         End If

@@ -12,13 +12,8 @@ Partial Public Class HoleLayoutControl
 
 #Region "Private Fields"
 
-  Private RenderedRingEntity2D As RingRenderer2D
-  Private ringEntity As RingEntity
   Private autoFiting As Boolean
   Private matchingOffset As Boolean
-  Private m_SelectedHole As Hole
-  Private selectedCharge As Charge
-  Private pivotingRegionColor As Color
   Private offsetHoleColor As Color
   Private offsetLineTextColor As Color
 
@@ -30,8 +25,8 @@ Partial Public Class HoleLayoutControl
   ''' Holes in a blast are skipped without a message. Locked holes are refused with a message. Any
   ''' other hole is removed only after the user confirms.
   ''' </summary>
-  Private Sub DeleteHole(ringEntity As RingEntity, hole As Hole)
-    If ringEntity Is Nothing Then
+  Private Sub DeleteHole(_ringEntity As RingEntity, hole As Hole)
+    If _ringEntity Is Nothing Then
       Return
     End If
 
@@ -45,36 +40,36 @@ Partial Public Class HoleLayoutControl
         Return
       End If
 
-      ringEntity.Ring.Holes.Remove(hole)
+      _ringEntity.Ring.Holes.Remove(hole)
       ' This runs after the hole is removed, so the removed hole's pivot can be dropped if no
       ' remaining hole uses it.
-      RingEntityActions.RemoveUnusedPivots(ringEntity)
+      RingEntityActions.RemoveUnusedPivots(_ringEntity)
     Else
       Return
     End If
 
-    If ringEntity IsNot Nothing Then
+    If _ringEntity IsNot Nothing Then
       ' This is reached only when a hole was actually removed; every other path returns earlier.
-      ringEntity.HolesManuallyChanged(Nothing)
+      _ringEntity.HolesManuallyChanged(Nothing)
     End If
   End Sub
 
-  Private Sub DeleteSlot(ringEntity As RingEntity)
-    If ringEntity Is Nothing Then
+  Private Sub DeleteSlot(_ringEntity As RingEntity)
+    If _ringEntity Is Nothing Then
       Exit Sub
     End If
 
-    If ringEntity.Ring.Slot.IsInBlast = False Then
+    If _ringEntity.Ring.Slot.IsInBlast = False Then
       If Not ShowYesNoMessageBox(My.Resources.UI_Strings.str_Do_you_wish_to_delete_the_selected_slot, My.Resources.UI_Strings.str_Delete_Slot) Then
         Exit Sub
       End If
 
-      ringEntity.DeleteSlot(True)
+      _ringEntity.DeleteSlot(True)
     End If
   End Sub
 
-  Private Sub DeleteCharge(ringEntity As RingEntity, charge As Charge)
-    If ringEntity Is Nothing OrElse charge Is Nothing OrElse charge.IsInBlast Then
+  Private Sub DeleteCharge(_ringEntity As RingEntity, charge As Charge)
+    If _ringEntity Is Nothing OrElse charge Is Nothing OrElse charge.IsInBlast Then
       Exit Sub
     ElseIf Not ShowYesNoMessageBox(My.Resources.UI_Strings.str_Do_you_wish_to_delete_the_selected, My.Resources.UI_Strings.str_Delete_Charge) Then
       Exit Sub
@@ -90,36 +85,36 @@ Partial Public Class HoleLayoutControl
       hole.Load = False
     End If
 
-    If ringEntity IsNot Nothing Then
-      ringEntity.ChargesManuallyChanged(Nothing)
+    If _ringEntity IsNot Nothing Then
+      _ringEntity.ChargesManuallyChanged(Nothing)
     End If
   End Sub
 
-  Private Sub DeleteSlotDeck(ringEntity As RingEntity, slotDeck As SlotDeck)
-    If ringEntity IsNot Nothing AndAlso slotDeck IsNot Nothing AndAlso Not slotDeck.Slot.IsInBlast Then
+  Private Sub DeleteSlotDeck(_ringEntity As RingEntity, slotDeck As SlotDeck)
+    If _ringEntity IsNot Nothing AndAlso slotDeck IsNot Nothing AndAlso Not slotDeck.Slot.IsInBlast Then
       If Not ShowYesNoMessageBox(My.Resources.UI_Strings.str_Do_you_wish_to_delete_the_selected_slot1, My.Resources.UI_Strings.str_Delete_Slot_Deck) Then
         Exit Sub
       End If
 
-      ringEntity.Ring.Slot.Decks.Remove(slotDeck)
-      For Each hole In ringEntity.Ring.Slot.Holes
+      _ringEntity.Ring.Slot.Decks.Remove(slotDeck)
+      For Each hole In _ringEntity.Ring.Slot.Holes
         ' Removing the deck does not remove its charges from the slot holes, so they are removed
         ' from every hole here as well.
         hole.Charges.RemoveAll(Function(x) slotDeck.Charges.Contains(x))
       Next
       ' The removed deck's charges are passed on so listeners know which charges went.
-      ringEntity.ChargesManuallyChanged(slotDeck.Charges)
+      _ringEntity.ChargesManuallyChanged(slotDeck.Charges)
 
       ' We have removed all the decks, so select the whole slot
-      If ringEntity.Ring.Slot IsNot Nothing AndAlso ringEntity.Ring.Slot.Decks IsNot Nothing AndAlso ringEntity.Ring.Slot.Decks.Count = 0 Then
-        ringEntity.SlotSelected = True
+      If _ringEntity.Ring.Slot IsNot Nothing AndAlso _ringEntity.Ring.Slot.Decks IsNot Nothing AndAlso _ringEntity.Ring.Slot.Decks.Count = 0 Then
+        _ringEntity.SlotSelected = True
       End If
     End If
   End Sub
 
-  Private Sub DeletePrimer(ringEntity As RingEntity, pp As PrimingPoint)
+  Private Sub DeletePrimer(_ringEntity As RingEntity, pp As PrimingPoint)
     ' A primer cannot be deleted while its charge's hole is in a blast.
-    If ringEntity Is Nothing OrElse pp Is Nothing OrElse pp.Charge.Hole.isInBlast Then
+    If _ringEntity Is Nothing OrElse pp Is Nothing OrElse pp.Charge.Hole.isInBlast Then
       Return
     End If
 
@@ -128,7 +123,7 @@ Partial Public Class HoleLayoutControl
     End If
 
     pp.Charge.primingPoints.Remove(pp)
-    ringEntity.PrimersManuallyChanged()
+    _ringEntity.PrimersManuallyChanged()
   End Sub
 
   ''' <summary>
@@ -146,19 +141,19 @@ Partial Public Class HoleLayoutControl
     MyBase.OnPaint(e)
     matchingOffset = False
 
-    If RenderedRingEntity2D Is Nothing Then
+    If _renderer Is Nothing Then
       Return
     End If
 
     ' The pivoting-region overlay is drawn only while auto-fitting or while dragging a hole pivot
     ' or slot collar.
     If autoFiting OrElse CurrentAction = HoleLayoutControl.ActionType.DraggingHolePivot OrElse CurrentAction = HoleLayoutControl.ActionType.DraggingSlotCollar Then
-      If ringEntity.PivotingRegion IsNot Nothing Then
-        Dim region = ringEntity.PivotingRegion
+      If _ringEntity.PivotingRegion IsNot Nothing Then
+        Dim region = _ringEntity.PivotingRegion
         Using offlsetLinePen As New Pen(offsetLineTextColor)
-          Dim drillDir = ringEntity.getDrillDirection
-          Dim minDir = ringEntity.Ring.plane.normal.Rotate(ringEntity.DrillingParameters.MinAngle, drillDir)
-          Dim maxDir = ringEntity.Ring.plane.normal.Rotate(ringEntity.DrillingParameters.MaxAngle, drillDir)
+          Dim drillDir = _ringEntity.getDrillDirection
+          Dim minDir = _ringEntity.Ring.plane.normal.Rotate(_ringEntity.DrillingParameters.MinAngle, drillDir)
+          Dim maxDir = _ringEntity.Ring.plane.normal.Rotate(_ringEntity.DrillingParameters.MaxAngle, drillDir)
           Dim extremePoints = region.FindExtremePoints(drillDir)
 
           ' When drilling upward, the extreme points trade places. Item1 stays the start of the
@@ -168,14 +163,14 @@ Partial Public Class HoleLayoutControl
             extremePoints = New Tuple(Of Point3, Point3)(extremePoints.Item2, temp)
           End If
 
-          Dim pt1 = RenderedRingEntity2D.Viewport.Model2DToScreen(RenderedRingEntity2D.To2d(extremePoints.Item1))
+          Dim pt1 = _renderer.Viewport.Model2DToScreen(_renderer.To2d(extremePoints.Item1))
           ' Each angle ray is 5 model units long, measured from its extreme point.
-          Dim pt2 = RenderedRingEntity2D.Viewport.Model2DToScreen(RenderedRingEntity2D.To2d(extremePoints.Item1 + 5 * minDir))
+          Dim pt2 = _renderer.Viewport.Model2DToScreen(_renderer.To2d(extremePoints.Item1 + 5 * minDir))
 
           e.Graphics.DrawSafeLine(offlsetLinePen, pt1, pt2)
 
-          pt1 = RenderedRingEntity2D.Viewport.Model2DToScreen(RenderedRingEntity2D.To2d(extremePoints.Item2))
-          pt2 = RenderedRingEntity2D.Viewport.Model2DToScreen(RenderedRingEntity2D.To2d(extremePoints.Item2 + 5 * maxDir))
+          pt1 = _renderer.Viewport.Model2DToScreen(_renderer.To2d(extremePoints.Item2))
+          pt2 = _renderer.Viewport.Model2DToScreen(_renderer.To2d(extremePoints.Item2 + 5 * maxDir))
 
           e.Graphics.DrawSafeLine(offlsetLinePen, pt1, pt2)
 
@@ -186,10 +181,10 @@ Partial Public Class HoleLayoutControl
 
           ' A computed region is outlined here. A manual region is drawn further down, outside the
           ' dragging condition.
-          If Not ringEntity.PivotingRegionIsManual Then
-            Using regionPen As New Pen(pivotingRegionColor)
+          If Not _ringEntity.PivotingRegionIsManual Then
+            Using regionPen As New Pen(_pivotingRegionColor)
               If region.PlacementBoundary IsNot Nothing Then
-                Dim pts = RenderedRingEntity2D.Viewport.Model2DToScreen(RenderedRingEntity2D.To2d(region.PlacementBoundary.points))
+                Dim pts = _renderer.Viewport.Model2DToScreen(_renderer.To2d(region.PlacementBoundary.points))
                 e.Graphics.DrawSafePolygon(regionPen, pts)
               End If
 
@@ -201,7 +196,7 @@ Partial Public Class HoleLayoutControl
                   If path Is Nothing Then
                     Continue For
                   End If
-                  Dim pts = RenderedRingEntity2D.Viewport.Model2DToScreen(RenderedRingEntity2D.To2d(path.points))
+                  Dim pts = _renderer.Viewport.Model2DToScreen(_renderer.To2d(path.points))
                   e.Graphics.DrawSafePolygon(regionPen, pts)
                 Next
               End If
@@ -215,12 +210,12 @@ Partial Public Class HoleLayoutControl
 
               ' A hole with no pivot of its own uses the region pivot nearest its collar-toe line.
               Dim pivotPt = If(h.PivotPoint IsNot Nothing,
-                               RenderedRingEntity2D.To2d(h.PivotPoint),
-                               RenderedRingEntity2D.To2d(region.FindNearestPivot(New Line(h.Collar, h.Toe))))
+                               _renderer.To2d(h.PivotPoint),
+                               _renderer.To2d(region.FindNearestPivot(New Line(h.Collar, h.Toe))))
               Dim pts = region.GetMastOutline(h.Direction, pivotPt)
-              e.Graphics.DrawSafePolygon(pen, RenderedRingEntity2D.Viewport.Model2DToScreen(pts.ToArray))
-            ElseIf SlotSelected AndAlso ringEntity.Ring.Slot IsNot Nothing Then
-              Dim outerHoles = ringEntity.Ring.Slot.OuterHoles
+              e.Graphics.DrawSafePolygon(pen, _renderer.Viewport.Model2DToScreen(pts.ToArray))
+            ElseIf SlotSelected AndAlso _ringEntity.Ring.Slot IsNot Nothing Then
+              Dim outerHoles = _ringEntity.Ring.Slot.OuterHoles
               For i = 0 To outerHoles.Length - 1
                 Dim h = outerHoles(i)
 
@@ -228,30 +223,30 @@ Partial Public Class HoleLayoutControl
                   Continue For
                 End If
 
-                Dim pivotPt = RenderedRingEntity2D.To2d(ringEntity.Ring.Slot.FindPivot(h))
+                Dim pivotPt = _renderer.To2d(_ringEntity.Ring.Slot.FindPivot(h))
                 Dim pts = region.GetMastOutline(h.Direction, pivotPt)
 
-                e.Graphics.DrawSafePolygon(pen, RenderedRingEntity2D.Viewport.Model2DToScreen(pts.ToArray))
+                e.Graphics.DrawSafePolygon(pen, _renderer.Viewport.Model2DToScreen(pts.ToArray))
               Next
             End If
           End Using
 
           ' Later steps can overwrite this start point, and the last one wins. The offset-line
           ' point beats the interval reference point, which beats this default.
-          Dim point = If(ringEntity.RingSet.TargetLine Is Nothing, Point3.midpoint(extremePoints.Item1, extremePoints.Item2), ringEntity.OffsetReferencePoint)
+          Dim point = If(_ringEntity.RingSet.TargetLine Is Nothing, Point3.midpoint(extremePoints.Item1, extremePoints.Item2), _ringEntity.OffsetReferencePoint)
 
-          If ringEntity.DrillingParameters.UseInterval Then
-            point = ringEntity.OffsetReferencePoint
-            Dim dir = drillDir.crossProduct(ringEntity.getPlane.normal).norm
+          If _ringEntity.DrillingParameters.UseInterval Then
+            point = _ringEntity.OffsetReferencePoint
+            Dim dir = drillDir.crossProduct(_ringEntity.getPlane.normal).norm
 
             Using offsetLinepen As New Pen(Color.DarkOrange)
               ' The interval is centred on the reference point. For example, an IntervalWidth of 4
               ' puts each end 2 units away.
-              Dim d As Double = ringEntity.DrillingParameters.IntervalWidth / 2
-              Dim left = RenderedRingEntity2D.Viewport.Model2DToScreen(RenderedRingEntity2D.To2d(point - d * dir))
-              Dim right = RenderedRingEntity2D.Viewport.Model2DToScreen(RenderedRingEntity2D.To2d(point + d * dir))
+              Dim d As Double = _ringEntity.DrillingParameters.IntervalWidth / 2
+              Dim left = _renderer.Viewport.Model2DToScreen(_renderer.To2d(point - d * dir))
+              Dim right = _renderer.Viewport.Model2DToScreen(_renderer.To2d(point + d * dir))
               ' n is the screen direction of the tick marks at each interval end.
-              Dim n = RenderedRingEntity2D.Viewport.Model2DToScreen(RenderedRingEntity2D.To2d(drillDir)).Norm
+              Dim n = _renderer.Viewport.Model2DToScreen(_renderer.To2d(drillDir)).Norm
 
               e.Graphics.DrawSafeLine(offsetLinepen, left, right)
 
@@ -263,30 +258,30 @@ Partial Public Class HoleLayoutControl
             End Using
           End If
 
-          If ringEntity.RingSet.OffsetLine IsNot Nothing Then
+          If _ringEntity.RingSet.OffsetLine IsNot Nothing Then
             ' The cross is orange only when both the offset line and the interval are in use, and
             ' gray otherwise.
-            Using offsetLinepen As New Pen(If(ringEntity.DrillingParameters.UseOffsetLine AndAlso ringEntity.DrillingParameters.UseInterval, Color.DarkOrange, Color.Gray))
-              Dim pt As PointF = RenderedRingEntity2D.Viewport.Model2DToScreen(RenderedRingEntity2D.To2d(ringEntity.GetOffsetLinePoint()))
+            Using offsetLinepen As New Pen(If(_ringEntity.DrillingParameters.UseOffsetLine AndAlso _ringEntity.DrillingParameters.UseInterval, Color.DarkOrange, Color.Gray))
+              Dim pt As PointF = _renderer.Viewport.Model2DToScreen(_renderer.To2d(_ringEntity.GetOffsetLinePoint()))
 
               ' This draws a 12 px cross centred on the offset-line point.
               e.Graphics.DrawSafeLine(offsetLinepen, pt.X, pt.Y + 6, pt.X, pt.Y - 6)
               e.Graphics.DrawSafeLine(offsetLinepen, pt.X - 6, pt.Y, pt.X + 6, pt.Y)
             End Using
-            point = ringEntity.GetOffsetLinePoint()
+            point = _ringEntity.GetOffsetLinePoint()
           End If
 
-          If ringEntity.RingSet.TargetLine IsNot Nothing Then
+          If _ringEntity.RingSet.TargetLine IsNot Nothing Then
             Using targetLining As New Pen(Color.Red)
-              Dim pt As PointF = RenderedRingEntity2D.Viewport.Model2DToScreen(RenderedRingEntity2D.To2d(ringEntity.GetTargetLinePoint()))
+              Dim pt As PointF = _renderer.Viewport.Model2DToScreen(_renderer.To2d(_ringEntity.GetTargetLinePoint()))
 
               e.Graphics.DrawSafeLine(targetLining, pt.X, pt.Y + 6, pt.X, pt.Y - 6)
               e.Graphics.DrawSafeLine(targetLining, pt.X - 6, pt.Y, pt.X + 6, pt.Y)
             End Using
           End If
 
-          Dim point1 = RenderedRingEntity2D.Viewport.Model2DToScreen(RenderedRingEntity2D.To2d(point))
-          Dim point2 = RenderedRingEntity2D.Viewport.Model2DToScreen(RenderedRingEntity2D.To2d(point + 10 * drillDir))
+          Dim point1 = _renderer.Viewport.Model2DToScreen(_renderer.To2d(point))
+          Dim point2 = _renderer.Viewport.Model2DToScreen(_renderer.To2d(point + 10 * drillDir))
 
           e.Graphics.DrawSafeLine(offlsetLinePen, point1, point2)
         End Using
@@ -295,10 +290,10 @@ Partial Public Class HoleLayoutControl
 
     ' A manual region is drawn with a 2 px pen whatever the current action, but only when Dump is
     ' 0.
-    If ringEntity.PivotingRegionIsManual AndAlso ringEntity.PivotingRegion IsNot Nothing Then
-      Using regionPen As New Pen(pivotingRegionColor, 2)
-        Dim pts = RenderedRingEntity2D.Viewport.Model2DToScreen(RenderedRingEntity2D.To2d(ringEntity.PivotingRegion.PlacementBoundary.points))
-        Select Case ringEntity.Dump
+    If _ringEntity.PivotingRegionIsManual AndAlso _ringEntity.PivotingRegion IsNot Nothing Then
+      Using regionPen As New Pen(_pivotingRegionColor, 2)
+        Dim pts = _renderer.Viewport.Model2DToScreen(_renderer.To2d(_ringEntity.PivotingRegion.PlacementBoundary.points))
+        Select Case _ringEntity.Dump
           Case 0
             e.Graphics.DrawSafePolygon(regionPen, pts)
         End Select
@@ -313,11 +308,11 @@ Partial Public Class HoleLayoutControl
       End If
     End If
 
-    If ringEntity.ErrorData IsNot Nothing Then
+    If _ringEntity.ErrorData IsNot Nothing Then
       With e.Graphics
-        Dim textSize = .MeasureString(DirectCast(ringEntity.ErrorData, Exception).Message, Font)
+        Dim textSize = .MeasureString(DirectCast(_ringEntity.ErrorData, Exception).Message, Font)
         ' The message sits 10 px from the left edge and 10 px above Bar1.
-        .DrawString(DirectCast(ringEntity.ErrorData, Exception).Message, Font, Brushes.Red, New PointF(10, Height - 10 - textSize.Height - Bar1.Height))
+        .DrawString(DirectCast(_ringEntity.ErrorData, Exception).Message, Font, Brushes.Red, New PointF(10, Height - 10 - textSize.Height - Bar1.Height))
       End With
     End If
 
@@ -325,18 +320,20 @@ Partial Public Class HoleLayoutControl
 
     DrawSelectedEntities(e.Graphics)
 
-    If CurrentAction = HoleLayoutControl.ActionType.DraggingChargeCollar AndAlso selectedCharge IsNot Nothing Then
+    If CurrentAction = HoleLayoutControl.ActionType.DraggingChargeCollar AndAlso _selectedCharge IsNot Nothing Then
       ' The ring set's manual collar spacing applies when manual spacing is on. Otherwise the
       ' loading delta is used.
-      Dim collarSpacing = If(_global.ActiveProject.ActiveScenario.ActiveRingSet.UseManualChargeSpacing, _global.ActiveProject.ActiveScenario.ActiveRingSet.ManualChargeCollarSpacing, ringEntity.LoadingParameters.LoadingDelta)
-      DrawChargeSpacing(e.Graphics, selectedCharge.collar, collarSpacing, selectedCharge.Explosive.Color)
+      Dim collarSpacing = If(_global.ActiveProject.ActiveScenario.ActiveRingSet.UseManualChargeSpacing, _global.ActiveProject.ActiveScenario.ActiveRingSet.ManualChargeCollarSpacing, _ringEntity.LoadingParameters.LoadingDelta)
+      DrawChargeSpacing(e.Graphics, _selectedCharge.collar, collarSpacing, _selectedCharge.Explosive.Color)
     End If
 
-    If CurrentAction = HoleLayoutControl.ActionType.DraggingChargeToe AndAlso selectedCharge IsNot Nothing Then
+    If CurrentAction = HoleLayoutControl.ActionType.DraggingChargeToe AndAlso _selectedCharge IsNot Nothing Then
       ' The toe end uses the same rule, with the manual toe spacing.
-      Dim toeSpacing = If(_global.ActiveProject.ActiveScenario.ActiveRingSet.UseManualChargeSpacing, _global.ActiveProject.ActiveScenario.ActiveRingSet.ManualChargeToeSpacing, ringEntity.LoadingParameters.LoadingDelta)
-      DrawChargeSpacing(e.Graphics, selectedCharge.toe, toeSpacing, selectedCharge.Explosive.Color)
+      Dim toeSpacing = If(_global.ActiveProject.ActiveScenario.ActiveRingSet.UseManualChargeSpacing, _global.ActiveProject.ActiveScenario.ActiveRingSet.ManualChargeToeSpacing, _ringEntity.LoadingParameters.LoadingDelta)
+      DrawChargeSpacing(e.Graphics, _selectedCharge.toe, toeSpacing, _selectedCharge.Explosive.Color)
     End If
+    ' The drag step painted, the next mouse move may edit again.
+    ydq = False
   End Sub
 
   Protected Overrides Sub OnPropertyChanged(propertyName As String)

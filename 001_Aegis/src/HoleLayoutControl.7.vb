@@ -37,7 +37,6 @@ Partial Public Class HoleLayoutControl
     ''' <summary>
     ''' Primers mode shows handles on every primer in the ring.
     ''' </summary>
-    Private _selectionType As HoleLayoutControl.SelectionType
 
     Private _restoreViewport As Boolean
 
@@ -160,7 +159,7 @@ Partial Public Class HoleLayoutControl
             Exit Sub
         End If
 
-        If _selectionType = HoleLayoutControl.SelectionType.Primers Then
+        If _selectionMode = HoleLayoutControl.SelectionType.Primers Then
             Dim primerGlyphGroup As List(Of Tuple(Of PointF, Color, Object)) = New List(Of Tuple(Of PointF, Color, Object))
 
             For Each ringHole In _ringEntity.Ring.Holes
@@ -212,7 +211,7 @@ Partial Public Class HoleLayoutControl
 
         ' Control point handles are shown only for a manual pivoting region, and never while the
         ' drill range is being dragged.
-        If _showPivotingRegionPoints AndAlso _ringEntity.PivotingRegionIsManual AndAlso GetCurrentAction() <> HoleLayoutControl.ActionType.DraggingDrillRange AndAlso Not _ringEntity.ContainsLockedHoles Then
+        If _showPivotingRegionPoints AndAlso _ringEntity.PivotingRegionIsManual AndAlso CurrentAction <> HoleLayoutControl.ActionType.DraggingDrillRange AndAlso Not _ringEntity.ContainsLockedHoles Then
             Dim controlPointGlyphs = New List(Of Tuple(Of PointF, Color, Object))
 
             Dim splinePoints = _ringEntity.PivotingRegion.ControlPoints
@@ -231,7 +230,7 @@ Partial Public Class HoleLayoutControl
 
         ' Reference line handles need a ring outside any blast, with no edit under way, a pivoting
         ' region and the reference line shown. Otherwise the glyphs stay empty.
-        If RingEntityAccessors.RingAssociatedWithBlast(_ringEntity) OrElse _ringEntity.EditState <> EntityEditState.NotSet OrElse _ringEntity.PivotingRegion Is Nothing OrElse Not _showReferenceLine Then Exit Sub
+        If RingEntityAccessors.RingAssociatedWithBlast(_ringEntity) OrElse _ringEntity.EditState <> RingEntity.EditStates.Unedited OrElse _ringEntity.PivotingRegion Is Nothing OrElse Not _showReferenceLine Then Exit Sub
 
         Dim glyphGroup = New List(Of Tuple(Of PointF, Color, Object))
 

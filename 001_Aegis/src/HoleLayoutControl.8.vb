@@ -22,23 +22,10 @@ Imports calmeZo.Utilities.Extensions.SystemGraphics
 Partial Public Class HoleLayoutControl
     Inherits StopeSectionControl2
 
-    Private _riRingRenderer As RingRenderer2D
-    Private _refRingEntity As RingEntity
-    Private _barDrill As DevComponents.DotNetBar.ButtonItem
-    Private _barSelectCharge As DevComponents.DotNetBar.ButtonItem
-    Private _barSelectPrimer As DevComponents.DotNetBar.ButtonItem
-    Private _cnGroupDrillSelection As DevComponents.DotNetBar.ItemContainer
-    Private _barDisplayOptions As DevComponents.DotNetBar.ButtonItem
 
     Private _riPointMarker As Point3
 
-    Private _barShowToeCircles As DevComponents.DotNetBar.ButtonItem
-    Private _barGridLines As DevComponents.DotNetBar.ButtonItem
     Private _barManualSpacing As DevComponents.DotNetBar.ButtonItem
-    Private _barShowDisplayGuides As DevComponents.DotNetBar.ButtonItem
-    Private _barShowElevation As DevComponents.DotNetBar.ButtonItem
-    Private _barAlignView As DevComponents.DotNetBar.ButtonItem
-    Private _barDisplaySettings As DevComponents.DotNetBar.ButtonItem
 
 
     ''' <summary>
@@ -51,7 +38,7 @@ Partial Public Class HoleLayoutControl
         Dim hotHole = TryCast(hotObject, Hole)
         If hotHole IsNot Nothing Then
             ' Diameter is twice the radius, so a radius of 0.051 shows as 0.102.
-            Return New System.Tuple(Of String, String)(HoleExtensions.GetId(hotHole), String.Format(UIStrings.str_HoleDetail, LengthToString(hotHole.length), DiameterToString(2 * hotHole.Radius)))
+            Return New System.Tuple(Of String, String)(HoleExtensions.GetId(hotHole), String.Format(My.Resources.UI_Strings.str_HoleDetail, LengthToString(hotHole.length), DiameterToString(2 * hotHole.Radius)))
         End If
 
         Dim hotCharge = TryCast(hotObject, Charge)
@@ -60,7 +47,7 @@ Partial Public Class HoleLayoutControl
             ' A charge whose hole or hole charges are missing gets no charge tooltip. It falls
             ' through to the later checks, which end in Nothing.
             If hotHole?.Charges IsNot Nothing Then
-                Dim message As String = String.Format(UIStrings.str_ChargeDetail, hotCharge.Explosive.ID, DiameterToString(2 * hotCharge.Radius),
+                Dim message As String = String.Format(My.Resources.UI_Strings.str_ChargeDetail, hotCharge.Explosive.ID, DiameterToString(2 * hotCharge.Radius),
                                                          Environment.NewLine, LengthToString(hotCharge.length), MassToString(hotCharge.mass))
 
                 Return New System.Tuple(Of String, String)(ChargeExtensions.GetId(hotCharge, True), message)
@@ -72,7 +59,7 @@ Partial Public Class HoleLayoutControl
 
             Dim charge_slot = priming_point.Charge?.Hole
             If charge_slot IsNot Nothing Then
-                Dim id As String = PrimingPointExtensions.GetId(priming_point, True, True)
+                Dim id As String = priming_point.GetId(True, True)
                 ' This is the primer's distance from the collar: the charge toe projected
                 ' along the hole, less the primer's relative position. A toe at 14.0 and a
                 ' position of 2.5 give 11.5.
@@ -127,14 +114,14 @@ Partial Public Class HoleLayoutControl
         Dim rev As New List(Of Tuple(Of RingEntity, Boolean))
         For Each rev_r As RingEntity In _ringSet.RingEntities
             rev.Add(New Tuple(Of RingEntity, Boolean)(rev_r, rev_r.Visible))
-            rev_r.Visible = (rev_r Is _refRingEntity)
+            rev_r.Visible = (rev_r Is _ringEntity)
         Next
 
         ' This runs after the hiding loop, so rings ahead and behind stay visible even though
         ' they are not the reference ring.
         If _global.Theme.LightTableProperties.ShowLightTableHoles Then
-            If _riRingRenderer.RingsAhead IsNot Nothing AndAlso _riRingRenderer.RingsAhead.Count > 0 Then _riRingRenderer.RingsAhead.ForEach(Sub(r) r.Visible = True)
-            If _riRingRenderer.RingsBehind IsNot Nothing AndAlso _riRingRenderer.RingsBehind.Count > 0 Then _riRingRenderer.RingsBehind.ForEach(Sub(r) r.Visible = True)
+            If _renderer.RingsAhead IsNot Nothing AndAlso _renderer.RingsAhead.Count > 0 Then _renderer.RingsAhead.ForEach(Sub(r) r.Visible = True)
+            If _renderer.RingsBehind IsNot Nothing AndAlso _renderer.RingsBehind.Count > 0 Then _renderer.RingsBehind.ForEach(Sub(r) r.Visible = True)
         End If
 
         Dim state As ViewPlaneState = ViewPlaneState.getInstance()
@@ -158,11 +145,11 @@ Partial Public Class HoleLayoutControl
     Private Sub HandleNewSlot(ByVal sender As Object, ByVal e As HoleLayoutContextMenu.NewSlotHoleLayoutContextEventArgs)
         ' Without a global context or a reference ring there is no ring to add the pattern to,
         ' so the event is ignored.
-        If Me._global Is Nothing OrElse _refRingEntity Is Nothing Then
+        If Me._global Is Nothing OrElse _ringEntity Is Nothing Then
             Exit Sub
         End If
 
-        _global.Actions.AddSlotToRing(Me, _refRingEntity, e.Pattern)
+        _global.Actions.AddSlotToRing(Me, _ringEntity, e.Pattern)
     End Sub
 
 
@@ -174,8 +161,8 @@ Partial Public Class HoleLayoutControl
     Private Sub DrawPointMarkerCircle(ByVal g As Graphics, ByVal ptCentre As Point3, ByVal radius As Double)
         ' Radius is in model units. Multiplying by the viewport scale gives pixels, so 0.5 at
         ' scale 40 is 20 px.
-        Dim rad As Single = CSng(radius) * _riRingRenderer.Viewport.Scale
-        Dim pt = _riRingRenderer.Viewport.Model2DToScreen(_riRingRenderer.To2d(ptCentre))
+        Dim rad As Single = CSng(radius) * _renderer.Viewport.Scale
+        Dim pt = _renderer.Viewport.Model2DToScreen(_renderer.To2d(ptCentre))
 
         ' The ellipse is given by its bounding box: the corner sits one radius up and left of
         ' the centre, and the box is two radii wide. Pens.Green is a shared stock pen and is
@@ -203,7 +190,7 @@ Partial Public Class HoleLayoutControl
         If PointMarker Is Nothing OrElse g Is Nothing Then Exit Sub
 
         Using pen As New Pen(Color.Red)
-            Dim pt = _riRingRenderer.Viewport.Model2DToScreen(_riRingRenderer.To2d(PointMarker))
+            Dim pt = _renderer.Viewport.Model2DToScreen(_renderer.To2d(PointMarker))
 
             ' The arms are fixed at 6 pixels in screen space, so the crosshair keeps its size
             ' at any zoom.
@@ -213,8 +200,8 @@ Partial Public Class HoleLayoutControl
     End Sub
 
     Private Sub DrawPointMarkerCircle(ByVal g As Graphics, ByVal ptCentre As Point3, ByVal radius As Double, ByVal penColor As Color)
-        Dim rad As Single = CSng(radius) * _riRingRenderer.Viewport.Scale
-        Dim pt = _riRingRenderer.Viewport.Model2DToScreen(_riRingRenderer.To2d(ptCentre))
+        Dim rad As Single = CSng(radius) * _renderer.Viewport.Scale
+        Dim pt = _renderer.Viewport.Model2DToScreen(_renderer.To2d(ptCentre))
 
         ' Unlike the overload above, this pen is created on each call and disposed after
         ' drawing.
@@ -227,28 +214,28 @@ Partial Public Class HoleLayoutControl
     ''' Builds the hole, charge and primer selection group and the display options menu on Bar1.
     ''' </summary>
     Public Sub CreateHoleLayoutControlButtons()
-        _barDrill = New DevComponents.DotNetBar.ButtonItem()
-        _barSelectCharge = New DevComponents.DotNetBar.ButtonItem()
-        _barSelectPrimer = New DevComponents.DotNetBar.ButtonItem()
-        _cnGroupDrillSelection = New DevComponents.DotNetBar.ItemContainer()
-        _cnGroupDrillSelection.BackgroundStyle.BackColor = Color.Transparent
-        _cnGroupDrillSelection.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {_barDrill, _barSelectCharge, _barSelectPrimer})
+        holesButton = New DevComponents.DotNetBar.ButtonItem()
+        chargesButton = New DevComponents.DotNetBar.ButtonItem()
+        primersButton = New DevComponents.DotNetBar.ButtonItem()
+        selectionButtonsContainer = New DevComponents.DotNetBar.ItemContainer()
+        selectionButtonsContainer.BackgroundStyle.BackColor = Color.Transparent
+        selectionButtonsContainer.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {holesButton, chargesButton, primersButton})
         ' Inserting at index 0 puts the selection group first in the bar.
-        Me.Bar1.Items.Add(_cnGroupDrillSelection, 0)
+        Me.Bar1.Items.Add(selectionButtonsContainer, 0)
 
-        _barDrill.Image = My.Resources.aegis_icons.drill_select_16x15
+        holesButton.Image = My.Resources.Resources.drill_select_16x15
         ' All three buttons share HandleSelectItem, which receives the clicked button as
         ' sender.
-        AddHandler _barDrill.Click, AddressOf HandleSelectItem
-        SuperTooltip1.SetSuperTooltip(_barDrill, New DevComponents.DotNetBar.SuperTooltipInfo(My.Resources.UI_Strings.str_Hole_Select, String.Empty, My.Resources.UI_Strings.str_Select_holes_for_editing, Nothing, Nothing, CType(16, DevComponents.DotNetBar.eTooltipColor)))
-        _barSelectCharge.Image = My.Resources.aegis_icons.charge_select_16x15
-        AddHandler _barSelectCharge.Click, AddressOf HandleSelectItem
-        SuperTooltip1.SetSuperTooltip(_barSelectCharge, New DevComponents.DotNetBar.SuperTooltipInfo(My.Resources.UI_Strings.str_Charge_Select, String.Empty, My.Resources.UI_Strings.str_Select_charges_for_editing, Nothing, Nothing, CType(16, DevComponents.DotNetBar.eTooltipColor)))
-        _barSelectPrimer.Image = My.Resources.aegis_icons.primer_select_16x15
-        AddHandler _barSelectPrimer.Click, AddressOf HandleSelectItem
-        SuperTooltip1.SetSuperTooltip(_barSelectPrimer, New DevComponents.DotNetBar.SuperTooltipInfo(My.Resources.UI_Strings.str_Primer_Select, String.Empty, My.Resources.UI_Strings.str_Select_priming_points_for_editing, Nothing, Nothing, CType(16, DevComponents.DotNetBar.eTooltipColor)))
+        AddHandler holesButton.Click, AddressOf HandleSelectItem
+        SuperTooltip1.SetSuperTooltip(holesButton, New DevComponents.DotNetBar.SuperTooltipInfo(My.Resources.UI_Strings.str_Hole_Select, String.Empty, My.Resources.UI_Strings.str_Select_holes_for_editing, Nothing, Nothing, CType(16, DevComponents.DotNetBar.eTooltipColor)))
+        chargesButton.Image = My.Resources.Resources.charge_select_16x15
+        AddHandler chargesButton.Click, AddressOf HandleSelectItem
+        SuperTooltip1.SetSuperTooltip(chargesButton, New DevComponents.DotNetBar.SuperTooltipInfo(My.Resources.UI_Strings.str_Charge_Select, String.Empty, My.Resources.UI_Strings.str_Select_charges_for_editing, Nothing, Nothing, CType(16, DevComponents.DotNetBar.eTooltipColor)))
+        primersButton.Image = My.Resources.Resources.primer_select_16x15
+        AddHandler primersButton.Click, AddressOf HandleSelectItem
+        SuperTooltip1.SetSuperTooltip(primersButton, New DevComponents.DotNetBar.SuperTooltipInfo(My.Resources.UI_Strings.str_Primer_Select, String.Empty, My.Resources.UI_Strings.str_Select_priming_points_for_editing, Nothing, Nothing, CType(16, DevComponents.DotNetBar.eTooltipColor)))
         ' Hole selection is the initial mode.
-        _barDrill.Checked = True
+        holesButton.Checked = True
 
         Dim displayOptions = CreateDisplayOptions()
         If displayOptions IsNot Nothing Then
@@ -266,9 +253,9 @@ Partial Public Class HoleLayoutControl
             MyBase.RingSet = Value
             ' These buttons exist only after CreateDisplayOptions has run, hence the null
             ' checks. Without a ring set they are disabled.
-            If _barDisplaySettings IsNot Nothing Then _barDisplaySettings.Enabled = Value IsNot Nothing
-            If _barGridLines IsNot Nothing Then _barGridLines.Enabled = Value IsNot Nothing
-            If _barShowElevation IsNot Nothing Then _barShowElevation.Enabled = Value IsNot Nothing
+            If displaySettingsItem IsNot Nothing Then displaySettingsItem.Enabled = Value IsNot Nothing
+            If cellPlaneItem IsNot Nothing Then cellPlaneItem.Enabled = Value IsNot Nothing
+            If elevationGridItem IsNot Nothing Then elevationGridItem.Enabled = Value IsNot Nothing
             If _barManualSpacing Is Nothing Then Exit Property
 
             ' Manual spacing also needs AllowEdit.
@@ -287,79 +274,79 @@ Partial Public Class HoleLayoutControl
 
         ' BeginGroup is set on this button further down even when ShowScaleButton keeps it out
         ' of the menu.
-        _barShowElevation = New DevComponents.DotNetBar.ButtonItem()
-        _barDisplayOptions = New DevComponents.DotNetBar.ButtonItem()
+        elevationGridItem = New DevComponents.DotNetBar.ButtonItem()
+        optionsButton = New DevComponents.DotNetBar.ButtonItem()
 
-        _barDisplayOptions.Image = My.Resources.aegis_icons.settings_options_16x16
-        _barDisplayOptions.Style = CType(9, DevComponents.DotNetBar.eDotNetBarStyle)
-        _barDisplayOptions.AutoExpandOnClick = True
-        SuperTooltip1.SetSuperTooltip(_barDisplayOptions, New DevComponents.DotNetBar.SuperTooltipInfo(My.Resources.UI_Strings.str_Control_Display_Options, String.Empty, My.Resources.UI_Strings.str_Control_various_display_options, My.Resources.aegis_icons.settings_options_40x40, Nothing, CType(16, DevComponents.DotNetBar.eTooltipColor)))
+        optionsButton.Image = My.Resources.Resources.settings_options_16x16
+        optionsButton.Style = CType(9, DevComponents.DotNetBar.eDotNetBarStyle)
+        optionsButton.AutoExpandOnClick = True
+        SuperTooltip1.SetSuperTooltip(optionsButton, New DevComponents.DotNetBar.SuperTooltipInfo(My.Resources.UI_Strings.str_Control_Display_Options, String.Empty, My.Resources.UI_Strings.str_Control_various_display_options, My.Resources.Resources.settings_options_40x40, Nothing, CType(16, DevComponents.DotNetBar.eTooltipColor)))
 
-        _barShowToeCircles = New DevComponents.DotNetBar.ButtonItem()
-        _barShowToeCircles.AutoCheckOnClick = True
-        _barShowToeCircles.Text = My.Resources.UI_Strings.str_Show_Toe_Circles
-        AddHandler _barShowToeCircles.Click, AddressOf HandleShowToeCircles
+        circleOverlaysItem = New DevComponents.DotNetBar.ButtonItem()
+        circleOverlaysItem.AutoCheckOnClick = True
+        circleOverlaysItem.Text = My.Resources.UI_Strings.str_Show_Toe_Circles
+        AddHandler circleOverlaysItem.Click, AddressOf CircleOverlaysItem_Click
 
-        _barGridLines = New DevComponents.DotNetBar.ButtonItem()
-        _barGridLines.Checked = showGrid
-        _barGridLines.AutoCheckOnClick = True
-        _barGridLines.Text = My.Resources.UI_Strings.str_Show_Grid
-        _barGridLines.Enabled = _ringSet IsNot Nothing
-        AddHandler _barGridLines.Click, AddressOf HandleSetGridVisibility
+        cellPlaneItem = New DevComponents.DotNetBar.ButtonItem()
+        cellPlaneItem.Checked = showGrid
+        cellPlaneItem.AutoCheckOnClick = True
+        cellPlaneItem.Text = My.Resources.UI_Strings.str_Show_Grid
+        cellPlaneItem.Enabled = _ringSet IsNot Nothing
+        AddHandler cellPlaneItem.Click, AddressOf CellPlaneItem_Click
 
         _barManualSpacing = New DevComponents.DotNetBar.ButtonItem()
         _barManualSpacing.Text = My.Resources.UI_Strings.str_Set_Collar_and_Toe_Spacing_Manually
         _barManualSpacing.Enabled = _ringSet IsNot Nothing
-        AddHandler _barManualSpacing.Click, AddressOf HandleManualSpacing
+        AddHandler _barManualSpacing.Click, AddressOf ToePositionItem_Click
 
-        _barShowDisplayGuides = New DevComponents.DotNetBar.ButtonItem()
-        _barShowDisplayGuides.AutoCheckOnClick = True
-        _barShowDisplayGuides.Text = My.Resources.UI_Strings.str_Show_Display_Guides
-        _barShowDisplayGuides.Image = My.Resources.aegis_icons.show_guides_16x16
-        AddHandler _barShowDisplayGuides.Click, AddressOf HandleShowDisplayGuides
+        referenceLineItem = New DevComponents.DotNetBar.ButtonItem()
+        referenceLineItem.AutoCheckOnClick = True
+        referenceLineItem.Text = My.Resources.UI_Strings.str_Show_Display_Guides
+        referenceLineItem.Image = My.Resources.Resources.show_guides_16x16
+        AddHandler referenceLineItem.Click, AddressOf HandleShowDisplayGuides
 
-        _barShowElevation.AutoCheckOnClick = True
-        _barShowElevation.Text = My.Resources.UI_Strings.str_Show_Elevation
-        _barShowElevation.Enabled = _ringSet IsNot Nothing
-        AddHandler _barShowElevation.Click, AddressOf HandleShowElevation
+        elevationGridItem.AutoCheckOnClick = True
+        elevationGridItem.Text = My.Resources.UI_Strings.str_Show_Elevation
+        elevationGridItem.Enabled = _ringSet IsNot Nothing
+        AddHandler elevationGridItem.Click, AddressOf HoleLayoutGridItem_Click
 
-        _barAlignView = New DevComponents.DotNetBar.ButtonItem()
-        _barAlignView.Text = My.Resources.UI_Strings.str_Align_View
-        _barAlignView.Image = My.Resources.aegis_icons.eye_16x16
-        AddHandler _barAlignView.Click, AddressOf HandleAlignView
+        viewPlaneItem = New DevComponents.DotNetBar.ButtonItem()
+        viewPlaneItem.Text = My.Resources.UI_Strings.str_Align_View
+        viewPlaneItem.Image = My.Resources.Resources.eye_16x16
+        AddHandler viewPlaneItem.Click, AddressOf ViewPlaneItem_Click
 
-        _barDisplaySettings = New DevComponents.DotNetBar.ButtonItem()
-        _barDisplaySettings.Text = My.Resources.UI_Strings.str_Display_Settings
-        _barDisplaySettings.Image = My.Resources.aegis_icons.settings_options_16x16
-        _barDisplaySettings.Enabled = _ringSet IsNot Nothing
-        AddHandler _barDisplaySettings.Click, AddressOf HandleDisplaySettings
+        displaySettingsItem = New DevComponents.DotNetBar.ButtonItem()
+        displaySettingsItem.Text = My.Resources.UI_Strings.str_Display_Settings
+        displaySettingsItem.Image = My.Resources.Resources.settings_options_16x16
+        displaySettingsItem.Enabled = _ringSet IsNot Nothing
+        AddHandler displaySettingsItem.Click, AddressOf RingVisualizationMenu_Click
 
-        AddHandler _barDisplayOptions.PopupShowing, AddressOf HandleDisplayOptionsPopupShowing
+        AddHandler optionsButton.PopupShowing, AddressOf Grid_GotFocus
 
         ' The order of these Add calls is the order of the menu entries.
-        _barDisplayOptions.SubItems.Add(_barShowDisplayGuides)
-        _barDisplayOptions.SubItems.Add(_barShowToeCircles)
+        optionsButton.SubItems.Add(referenceLineItem)
+        optionsButton.SubItems.Add(circleOverlaysItem)
 
         ' The Elevation and Align View entries are added only when ShowScaleButton and
         ' ShowViewIn3DButton are set.
         If ShowScaleButton Then
-            _barDisplayOptions.SubItems.Add(_barShowElevation)
+            optionsButton.SubItems.Add(elevationGridItem)
         End If
 
-        _barShowElevation.BeginGroup = True
+        elevationGridItem.BeginGroup = True
 
-        _barDisplayOptions.SubItems.Add(_barGridLines)
+        optionsButton.SubItems.Add(cellPlaneItem)
         _barManualSpacing.BeginGroup = True
-        _barDisplayOptions.SubItems.Add(_barManualSpacing)
+        optionsButton.SubItems.Add(_barManualSpacing)
 
         If ShowViewIn3DButton Then
-            _barDisplayOptions.SubItems.Add(_barAlignView)
+            optionsButton.SubItems.Add(viewPlaneItem)
         End If
 
-        _barDisplaySettings.BeginGroup = True
-        _barDisplayOptions.SubItems.Add(_barDisplaySettings)
+        displaySettingsItem.BeginGroup = True
+        optionsButton.SubItems.Add(displaySettingsItem)
 
-        Return _barDisplayOptions
+        Return optionsButton
     End Function
 
     Private _adjacentRingSettings As AdjacentRingsDisplaySettings
@@ -375,16 +362,16 @@ Partial Public Class HoleLayoutControl
 
             _adjacentRingSettings = Value
 
-            If _riRingRenderer IsNot Nothing Then
-                _riRingRenderer.AdjacentRingSettings = _adjacentRingSettings
+            If _renderer IsNot Nothing Then
+                _renderer.AdjacentRingSettings = _adjacentRingSettings
                 If _global IsNot Nothing AndAlso _global.ActiveProject IsNot Nothing AndAlso _global.ActiveProject.ActiveScenario IsNot Nothing Then
                     ' Setting Nothing clears the renderer's settings but leaves the previous
                     ' adjacent ring list in place.
                     If _adjacentRingSettings IsNot Nothing Then
-                        _adjacentRings = FindAdjacentRings(_refRingEntity, _global.ActiveProject.ActiveScenario.RingSets,
+                        _adjacentRings = FindAdjacentRings(_ringEntity, _global.ActiveProject.ActiveScenario.RingSets,
                                                            _adjacentRingSettings.AdjacentRingTolerance)
 
-                        _riRingRenderer.AdjacentRings = _adjacentRings
+                        _renderer.AdjacentRings = _adjacentRings
                     End If
                 End If
             End If

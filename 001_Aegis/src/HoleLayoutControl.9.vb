@@ -20,8 +20,6 @@ Partial Public Class HoleLayoutControl
 
 #Region "Fields"
 
-    Private _ringRenderer As RingRenderer2D
-    Private _activeRing As RingEntity
     Private _activeHole As Hole
     Private _ringsAheadLineStyle As LineStyle2
     Private _ringsBehindLineStyle As LineStyle2
@@ -117,7 +115,7 @@ Partial Public Class HoleLayoutControl
 
                 If applyToAll Then
                     ' Apply-to-all works on the active ring and ignores the clicked charge.
-                    SplitAllCharges(_activeRing, positions)
+                    SplitAllCharges(_ringEntity, positions)
                 Else
                     SplitSingleCharge(charge, positions)
                 End If
@@ -220,8 +218,8 @@ Partial Public Class HoleLayoutControl
             ho.Charges.AddRange(ch_split_to_add)
             ho.Charges.Sort(New ChargePositionComparer)
             ' The selected charge may be the one just removed from the hole.
-            _activeRing.SelectedCharge = Nothing
-            _activeRing.ChargesManuallyChanged(ch_split_to_add)
+            _ringEntity.SelectedCharge = Nothing
+            _ringEntity.ChargesManuallyChanged(ch_split_to_add)
         End If
     End Sub
 
@@ -234,12 +232,12 @@ Partial Public Class HoleLayoutControl
             ' drives both charges and primers.
             If value = _showCharges Then Return
             _showCharges = value
-            If _ringRenderer IsNot Nothing Then
-                _ringRenderer.ShowCharges = _showCharges
+            If _renderer IsNot Nothing Then
+                _renderer.ShowCharges = _showCharges
             End If
 
-            If _ringRenderer IsNot Nothing Then
-                _ringRenderer.ShowPrimers = _showCharges
+            If _renderer IsNot Nothing Then
+                _renderer.ShowPrimers = _showCharges
             End If
             OnPropertyChanged("ShowCharges")
         End Set
@@ -247,10 +245,10 @@ Partial Public Class HoleLayoutControl
 
 
     Private Sub AddDrillHole(sender As Object, e As HoleLayoutContextEventArgs)
-        If _activeRing IsNot Nothing AndAlso _activeRing.Ring IsNot Nothing Then
+        If _ringEntity IsNot Nothing AndAlso _ringEntity.Ring IsNot Nothing Then
             ' Only DrillingException is caught and shown; other exceptions pass to the caller.
             Try
-                Dim pr As PivotingRegion2 = _activeRing.PivotingRegion
+                Dim pr As PivotingRegion2 = _ringEntity.PivotingRegion
                 Dim r As Double
 
                 Dim adjacentHoles As IEnumerable(Of Hole)
@@ -269,22 +267,22 @@ Partial Public Class HoleLayoutControl
                     ' Only holes whose plane normal is parallel to the selected ring's normal
                     ' count as neighbours; their count decides how the pivot and insert index
                     ' are chosen.
-                    adjacentHoles = _activeRing.Ring.Holes.Where(Function(x) (x.getPlane().GetNormal().IsParallel(_selectedRing.getPlane().GetNormal())))
+                    adjacentHoles = _ringEntity.Ring.Holes.Where(Function(x) (x.getPlane().GetNormal().IsParallel(_selectedRing.getPlane().GetNormal())))
 
                 End If
 
 
                 If adjacentHoles.Count = 0 Then
                     r = 0.1
-                    If _activeRing.DrillingParameters IsNot Nothing Then
-                        r = _activeRing.DrillingParameters.HoleRadius()
+                    If _ringEntity.DrillingParameters IsNot Nothing Then
+                        r = _ringEntity.DrillingParameters.HoleRadius()
                     End If
 
                     ' Without a reference point no hole is drilled and the method returns
                     ' below without a message.
-                    If _activeRing.ReferencePoint IsNot Nothing Then
-                        pivot_point = pr.FindNearestPivot(New Line(_activeRing.ReferencePoint, e.Point))
-                        newHole = _ringSet.RingGenerator.DrillHole(New Line(pivot_point, e.Point), r, _activeRing.Ring.plane, _activeRing.RingSet.Drill.MaximumHoleLength(), _activeRing.DrillingParameters, If(_activeRing.UsePivotingRegionAsDrift, _activeRing.PivotingRegion.PlacementBoundary(_activeRing.getPlane()).GetSegments(), Nothing))
+                    If _ringEntity.ReferencePoint IsNot Nothing Then
+                        pivot_point = pr.FindNearestPivot(New Line(_ringEntity.ReferencePoint, e.Point))
+                        newHole = _ringSet.RingGenerator.DrillHole(New Line(pivot_point, e.Point), r, _ringEntity.Ring.plane, _ringEntity.RingSet.Drill.MaximumHoleLength(), _ringEntity.DrillingParameters, If(_ringEntity.UsePivotingRegionAsDrift, _ringEntity.PivotingRegion.PlacementBoundary(_ringEntity.getPlane()).GetSegments(), Nothing))
                     End If
                 ElseIf adjacentHoles.Count = 1 Then
                     Dim hole0 = adjacentHoles.First()
@@ -292,7 +290,7 @@ Partial Public Class HoleLayoutControl
 
                     pivot_point = pr.FindNearestPivot(New Line(pivot0, e.Point))
                     ' The radius comes from the ring's first hole, not from hole0.
-                    newHole = _ringSet.RingGenerator.DrillHole(New Line(pivot_point, e.Point), _activeRing.Ring.Holes(0).Radius, _activeRing.Ring.plane, _activeRing.RingSet.Drill.MaximumHoleLength(), _activeRing.DrillingParameters, If(_activeRing.UsePivotingRegionAsDrift, _activeRing.PivotingRegion.PlacementBoundary(_activeRing.getPlane()).GetSegments(), Nothing))
+                    newHole = _ringSet.RingGenerator.DrillHole(New Line(pivot_point, e.Point), _ringEntity.Ring.Holes(0).Radius, _ringEntity.Ring.plane, _ringEntity.RingSet.Drill.MaximumHoleLength(), _ringEntity.DrillingParameters, If(_ringEntity.UsePivotingRegionAsDrift, _ringEntity.PivotingRegion.PlacementBoundary(_ringEntity.getPlane()).GetSegments(), Nothing))
                 Else
                     adjacent = adjacentHoles.ToList()
                     adjacent.Sort(Function(h1, h2) h1.Polyline.CalculateDistance(e.Point).CompareTo(h2.Polyline.CalculateDistance(e.Point)))
@@ -306,11 +304,11 @@ Partial Public Class HoleLayoutControl
                         Dim pivot0 = pr.FindNearestPivot(New Line(hole0.Collar, hole0.Toe))
 
                         pivot_point = pr.FindNearestPivot(New Line(pivot0, e.Point))
-                        newHole = _ringSet.RingGenerator.DrillHole(New Line(pivot_point, e.Point), _activeRing.Ring.Holes(0).Radius, _activeRing.Ring.plane, _activeRing.RingSet.Drill.MaximumHoleLength(), _activeRing.DrillingParameters, If(_activeRing.UsePivotingRegionAsDrift, _activeRing.PivotingRegion.PlacementBoundary(_activeRing.getPlane()).GetSegments(), Nothing))
+                        newHole = _ringSet.RingGenerator.DrillHole(New Line(pivot_point, e.Point), _ringEntity.Ring.Holes(0).Radius, _ringEntity.Ring.plane, _ringEntity.RingSet.Drill.MaximumHoleLength(), _ringEntity.DrillingParameters, If(_ringEntity.UsePivotingRegionAsDrift, _ringEntity.PivotingRegion.PlacementBoundary(_ringEntity.getPlane()).GetSegments(), Nothing))
                         ' The new hole goes at the end of the list unless the nearest hole is
                         ' the first one, in which case index stays 0 and it goes at the front.
-                        If _activeRing.Ring.Holes.IndexOf(adjacent(0)) > 0 Then
-                            index = _activeRing.Ring.Holes.Count
+                        If _ringEntity.Ring.Holes.IndexOf(adjacent(0)) > 0 Then
+                            index = _ringEntity.Ring.Holes.Count
                         End If
                     Else
                         'Between the two nearest holes
@@ -319,10 +317,10 @@ Partial Public Class HoleLayoutControl
                         Dim midPivot = Point3.midpoint(pivot1, pivot2)
 
                         pivot_point = pr.FindNearestPivot(New Line(midPivot, e.Point))
-                        newHole = _ringSet.RingGenerator.DrillHole(New Line(pivot_point, e.Point), adjacent(0).Radius, _activeRing.Ring.plane, _activeRing.RingSet.Drill.MaximumHoleLength(), _activeRing.DrillingParameters, If(_activeRing.UsePivotingRegionAsDrift, _activeRing.PivotingRegion.PlacementBoundary(_activeRing.getPlane()).GetSegments(), Nothing))
+                        newHole = _ringSet.RingGenerator.DrillHole(New Line(pivot_point, e.Point), adjacent(0).Radius, _ringEntity.Ring.plane, _ringEntity.RingSet.Drill.MaximumHoleLength(), _ringEntity.DrillingParameters, If(_ringEntity.UsePivotingRegionAsDrift, _ringEntity.PivotingRegion.PlacementBoundary(_ringEntity.getPlane()).GetSegments(), Nothing))
                         ' The larger index inserts the new hole after the earlier of the two,
                         ' which puts it between them when they are neighbours in the list.
-                        index = Math.Max(_activeRing.Ring.Holes.IndexOf(adjacent(0)), _activeRing.Ring.Holes.IndexOf(adjacent(1)))
+                        index = Math.Max(_ringEntity.Ring.Holes.IndexOf(adjacent(0)), _ringEntity.Ring.Holes.IndexOf(adjacent(1)))
                     End If
 
                 End If
@@ -333,22 +331,22 @@ Partial Public Class HoleLayoutControl
                 End If
 
                 newHole.PivotPoint = pivot_point
-                _activeRing.ErrorData = Nothing
-                _activeRing.Ring.Holes.Insert(index, newHole)
+                _ringEntity.ErrorData = Nothing
+                _ringEntity.Ring.Holes.Insert(index, newHole)
                 ' A pivot shared with an existing hole is recorded once.
-                If Not _activeRing.Ring.PivotPoints.Contains(pivot_point) Then
-                    _activeRing.Ring.PivotPoints.Add(pivot_point)
+                If Not _ringEntity.Ring.PivotPoints.Contains(pivot_point) Then
+                    _ringEntity.Ring.PivotPoints.Add(pivot_point)
                 End If
 
-                _ringSet.LoadingModule.LoadSingle(newHole, _activeRing.LoadingParameters)
+                _ringSet.LoadingModule.LoadSingle(newHole, _ringEntity.LoadingParameters)
                 ' Priming is handed the charges read from the hole after loading has run.
                 _ringSet.PrimingModule.PrimeCharges(newHole.Charges(), _ringSet.SelectedRing.PrimingParameters)
-                _activeRing.HolesManuallyChanged(New Hole() {newHole})
+                _ringEntity.HolesManuallyChanged(New Hole() {newHole})
                 ' Runs after the hole is inserted and before the next name is taken.
-                _activeRing.DetermineHoleNamingConventionStart()
+                _ringEntity.DetermineHoleNamingConventionStart()
 
-                If _activeRing.HoleNamingConvention IsNot Nothing Then
-                    newHole.Id = _activeRing.HoleNamingConvention.GetNextName()
+                If _ringEntity.HoleNamingConvention IsNot Nothing Then
+                    newHole.Id = _ringEntity.HoleNamingConvention.GetNextName()
                 End If
 
                 SelectedHole = newHole
@@ -424,8 +422,8 @@ Partial Public Class HoleLayoutControl
     End Sub
 
     Private Sub LoadQuad(sender As Object, e As EventArgs) Handles addPlaneButton.Click
-        If _activeRing IsNot Nothing Then
-            AddViewQuadToProject(_activeRing.Id)
+        If _ringEntity IsNot Nothing Then
+            AddViewQuadToProject(_ringEntity.Id)
         End If
     End Sub
 
@@ -443,8 +441,8 @@ Partial Public Class HoleLayoutControl
 
     Private Sub _global_NewTheme_LightTableRingsAheadLineStyle()
         _ringsAheadLineStyle = _global.Theme.LightTableProperties.LightTableRingsAheadLineStyle
-        If _ringRenderer IsNot Nothing Then
-            _ringRenderer.LightTableRingsAheadLineStyle = _ringsAheadLineStyle
+        If _renderer IsNot Nothing Then
+            _renderer.LightTableRingsAheadLineStyle = _ringsAheadLineStyle
         End If
         ' Repaints even when there is no renderer to take the new style.
         Me.Invalidate()
@@ -452,16 +450,16 @@ Partial Public Class HoleLayoutControl
 
     Private Sub _global_NewTheme_LightTableRingsBehindLineStyle()
         _ringsBehindLineStyle = _global.Theme.LightTableProperties.LightTableRingsBehindLineStyle
-        If _ringRenderer IsNot Nothing Then
-            _ringRenderer.LightTableRingsBehindLineStyle = _ringsBehindLineStyle
+        If _renderer IsNot Nothing Then
+            _renderer.LightTableRingsBehindLineStyle = _ringsBehindLineStyle
         End If
         Me.Invalidate()
     End Sub
 
     Private Sub _global_NewTheme_LightTableRingsAheadChargesLineStyle()
         _ringsAheadChargesLineStyle = _global.Theme.LightTableProperties.LightTableRingsAheadChargesLineStyle
-        If _ringRenderer IsNot Nothing Then
-            _ringRenderer.LightTableRingsAheadChargesLineStyle = _ringsAheadChargesLineStyle
+        If _renderer IsNot Nothing Then
+            _renderer.LightTableRingsAheadChargesLineStyle = _ringsAheadChargesLineStyle
         End If
         Me.Invalidate()
     End Sub

@@ -16,35 +16,21 @@ Partial Public Class HoleLayoutControl
     Inherits StopeSectionControl2
 
     Private Const HitTolerance As Single = 10.0!
-    Private ringRenderer As RingRenderer2D
     Private hotHole As Hole
     Private hotCharge As Charge
     Private hotPrimer As PrimingPoint
-    Private draggedPrimer As PrimingPoint
-    Private currentRingEntity As RingEntity
-    Private mouseDownPoint As PointF
-    Private mouseDownPoint3D As Point3
-    Private isMouseDown As Boolean
     Private holesButton As DevComponents.DotNetBar.ButtonItem
     Private chargesButton As DevComponents.DotNetBar.ButtonItem
     Private primersButton As DevComponents.DotNetBar.ButtonItem
     Private contextMenuShown As Boolean
-    Private holeContextMenu As HoleLayoutContextMenu
     Private selectionButtonsContainer As DevComponents.DotNetBar.ItemContainer
     Private _currentAction As ActionType
     Private isPanning As Boolean
-    Private cachedViewport As Viewport2D
-    Private angleConverter As IAngleConverter
-    Private defaultPrimer As Primer
-    Private defaultDetonator As Detonator
-    Private dragIndex As Integer
-    Private pivotingRegion As PivotingRegion2
 
     Private Const Epsilon As Double = 0.000001
     Private lastMousePoint As Nullable(Of PointF)
     Private dragStartValue As Nullable(Of Single)
     Private optionsButton As DevComponents.DotNetBar.ButtonItem
-    Private displaySettingsCoordinator As RingRendererDisplaySettingsCoordinator
 
     Public Const PIVOT_POINT_COLOR_PROPERTY_IDENTIFIER As String = "PivotPointColor"
     Private _pivotPointColor As Color
@@ -148,10 +134,10 @@ Partial Public Class HoleLayoutControl
             ' The coordinator is created only once, on the first assignment after which _global is
             ' set. Later assignments keep the same coordinator and never add the handler a second
             ' time.
-            If displaySettingsCoordinator Is Nothing AndAlso _global IsNot Nothing _
+            If _displaySettingsCoordinator Is Nothing AndAlso _global IsNot Nothing _
             Then
-                displaySettingsCoordinator = New RingRendererDisplaySettingsCoordinator(_global)
-                AddHandler displaySettingsCoordinator.
+                _displaySettingsCoordinator = New RingRendererDisplaySettingsCoordinator(_global)
+                AddHandler _displaySettingsCoordinator.
                     RingRendererDisplaySettingsUpdated,
                     AddressOf DisplaySettingsUpdatedHandler
             End If
@@ -330,8 +316,8 @@ Partial Public Class HoleLayoutControl
             Select Case _selectionMode
                 Case SelectionType.Primers
                     'clear selection and hot of ring renderer
-                    If Not ringRenderer Is Nothing Then _
-                    ringRenderer.ClearSelectionAndHot()
+                    If Not _renderer Is Nothing Then _
+                    _renderer.ClearSelectionAndHot()
 
                 Case Else
             End Select
@@ -348,9 +334,9 @@ Partial Public Class HoleLayoutControl
                 Case SelectionType.Holes
                     'Reset hot charge just in case slot is selected at the moment
                     hotCharge = Nothing
-                    If Not ringRenderer Is Nothing Then
-                        ringRenderer.HotCharge = Nothing
-                        ringRenderer.HotDeck = Nothing
+                    If Not _renderer Is Nothing Then
+                        _renderer.HotCharge = Nothing
+                        _renderer.HotDeck = Nothing
                     End If
 
                     ' A selected charge or primer maps up to its owning hole, and a selected deck
@@ -372,17 +358,17 @@ Partial Public Class HoleLayoutControl
                 Case SelectionType.Charges
                     'Reset hot hole just in case slot is selected at the moment
                     hotHole = Nothing
-                    If Not ringRenderer Is Nothing Then
-                        ringRenderer.HotHole = Nothing
-                        ringRenderer.SlotHot = False
+                    If Not _renderer Is Nothing Then
+                        _renderer.HotHole = Nothing
+                        _renderer.SlotHot = False
                     End If
 
                     'If a hole is selected
                     If SelectedHole IsNot Nothing AndAlso _selectedHole.Charges.Count = 1 Then
                         SelectedCharge = SelectedHole.Charges(0)
 
-                    ElseIf SlotSelected AndAlso currentRingEntity.Ring.Slot.Decks.Count = 1 Then
-                        SelectedSlotDeck = currentRingEntity.Ring.Slot.Decks(0)
+                    ElseIf SlotSelected AndAlso _ringEntity.Ring.Slot.Decks.Count = 1 Then
+                        SelectedSlotDeck = _ringEntity.Ring.Slot.Decks(0)
 
                     ElseIf _selectedPrimer IsNot Nothing Then
                         SelectedCharge = _selectedPrimer.Charge
@@ -400,9 +386,9 @@ Partial Public Class HoleLayoutControl
                     SlotSelected = False
                     hotHole = Nothing
                     hotCharge = Nothing
-                    If Not ringRenderer Is Nothing Then
-                        ringRenderer.HotCharge = Nothing
-                        ringRenderer.HotHole = Nothing
+                    If Not _renderer Is Nothing Then
+                        _renderer.HotCharge = Nothing
+                        _renderer.HotHole = Nothing
                     End If
 
                     ' A primer is picked only when the path is unambiguous: a hole with one charge

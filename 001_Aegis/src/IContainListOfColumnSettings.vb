@@ -1,7 +1,7 @@
 Imports UUBase.Common.UI.Controls.DataGrid
 Imports UUBase.Common.Core.Types
 Imports UUBase.Common.Core.Interfaces
-Public Interface IContainListOfColumnSettings
+Partial Public Interface IContainListOfColumnSettings
     Inherits IBindableObject
 
 #Region "Public Events"

@@ -24,6 +24,11 @@ Public Interface IParentForm
     ''' </summary>
     ''' <remarks></remarks>
     Sub Save()
+
+    ''' <summary>
+    ''' Whether the parent's controls take input: a child form turns them off while it is open.
+    ''' </summary>
+    Property ControlsEnabled As Boolean
 #End Region
 
 End Interface

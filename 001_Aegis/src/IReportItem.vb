@@ -55,6 +55,24 @@ Public Interface IReportItem
     ''' </summary>
     Sub writeToStream(ByVal outputStream As IO.Stream, ByVal saveAsReleaseVersion As Version)
     Property LockedLocation As Boolean
+
+    ' What the report hands each item before it is measured and drawn: the project, scenario,
+    ' blast, ring set and ring index it reports on, its page, the page count and the report's
+    ' settings; what the item tells the report: its context, its name, whether it must be
+    ' measured; and reading it back.
+    ReadOnly Property ItemName As String
+    ReadOnly Property Context As ItemContext
+    ReadOnly Property MeasureRequired As Boolean
+    WriteOnly Property Project As Project
+    WriteOnly Property Scenario As Scenario
+    WriteOnly Property Blast As Blast
+    WriteOnly Property RingSet As RingSet
+    WriteOnly Property Index As Integer
+    WriteOnly Property Page As Integer
+    WriteOnly Property PageCount As Integer
+    WriteOnly Property PageReference As ReportPage
+    WriteOnly Property ReportSettings As ReportSettings
+    Sub ReadFromStream(ByVal inputStream As IO.Stream)
 #End Region
 
 End Interface

@@ -14,6 +14,19 @@ Imports UU_IO.Surpac.Readers
 
 Public Class ImportPolylineForm
     Private polylineFiles As List(Of String)
+
+    Public Sub New(globalSettings As GlobalSettings)
+        InitializeComponent()
+        _global = globalSettings
+        AddHandler fileNameStromaTextbox.Click, AddressOf fileNameStromaTextbox_Click
+        AddHandler HelpButtonClicked, AddressOf OpenFileForm_HelpButtonClicked
+    End Sub
+
+    Private ReadOnly Property ActiveProject As Project
+        Get
+            Return _global.ActiveProject
+        End Get
+    End Property
     ''' <summary>
     ''' Each selected file is handled on its own. Missing files and unmatched extensions add
     ''' nothing, and the extension match ignores case.
@@ -45,7 +58,7 @@ Public Class ImportPolylineForm
                             ' Strings read with no colour come back as Color.Empty and are drawn
                             ' black instead.
                             Dim strngColor As Color = If(strng.ImportedColor <> color.Empty, strng.ImportedColor, Color.Black) 'because this is what 0,0,0 will bring us back with
-                            Dim polypath = New AegisPath(strng.points, strngColor, String.Format(UI_Strings.str_lblMixerBoundary_desc, nameNoExtension, counter.ToString("D2")), file) With {
+                            Dim polypath = New AegisPath(strng.points, strngColor, String.Format(My.Resources.UI_Strings.str_lblMixerBoundary_desc, nameNoExtension, counter.ToString("D2")), file) With {
                                 .GroupName = nameNoExtension}
                             ' Zero-length paths are dropped, but the counter has already advanced,
                             ' so numbering can skip, e.g. 01, 03.
@@ -135,7 +148,7 @@ Public Class ImportPolylineForm
                         ' Surpac strings always take wheel colours, not colours from the file.
                         For Each strng As PiecewiseLinearPath3 In reader.Strings
                             I += 1
-                            Dim polylineToImport As New AegisPath(strng.points, ColorWheel.GetNextColor, String.Format(UI_Strings.str_lblMixerBoundary_desc, layerName, I.ToString("D2")), file) With {.GroupName = layerName}
+                            Dim polylineToImport As New AegisPath(strng.points, ColorWheel.GetNextColor, String.Format(My.Resources.UI_Strings.str_lblMixerBoundary_desc, layerName, I.ToString("D2")), file) With {.GroupName = layerName}
                             If ((polylineToImport IsNot Nothing) AndAlso (polylineToImport.length > 0)) Then
                                 ActiveProject.CADPaths.Add(polylineToImport)
                                 polyPaths.Add(polylineToImport)
@@ -176,7 +189,7 @@ Public Class ImportPolylineForm
 
     Private Sub ChooseFile()
         ' All three extensions are offered together in one filter string.
-        Dim files As String = String.Format("{0}, {1}, {2}", ProjectConstants.Mesh_DXFFileExtension, ProjectConstants.Mesh_DatamineFileExtension, ProjectConstants.Surpac_STRFileExtension)
+        Dim files As String = String.Format("{0}, {1}, {2}|*{0};*{1};*{2}", ProjectConstants.Mesh_DXFFileExtension, ProjectConstants.Mesh_DatamineFileExtension, ProjectConstants.Surpac_STRFileExtension)
         Dim filenames() As String = OpenFileDialogPrompt(Me, My.Resources.UI_Strings.str_Select_File_to_Import, files, True)
         ' Pending messages are processed so the form repaints after the dialog closes, before the
         ' list is built.

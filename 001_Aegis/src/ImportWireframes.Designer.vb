@@ -56,7 +56,7 @@ Partial Class ImportWireframes
         Me.wireframesGrid.DataSource = Nothing
         Me.wireframesGrid.DefaultRowHeight = 0
         Me.wireframesGrid.DisplayBaseUnits = False
-        Me.wireframesGrid.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType.None
+        Me.wireframesGrid.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.None
         Me.wireframesGrid.GridTitle = Nothing
         Me.wireframesGrid.HScrollOffset = 0
         Me.wireframesGrid.InitialActiveRow = DevComponents.DotNetBar.SuperGrid.RelativeRow.FirstRow

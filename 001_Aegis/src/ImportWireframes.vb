@@ -40,6 +40,29 @@ Partial Public Class ImportWireframes
 #Region "Initialize Form - Constructor and Form Load"
 
     ''' <summary>
+    ''' The import list, empty; the files are read in the project's length unit (each file's unit
+    ''' may be changed in the list).
+    ''' </summary>
+    Sub New(ByVal globalSettings As GlobalSettings, cadViewport As UU_CAD.CADViewportControl)
+        InitializeComponent()
+        _global = globalSettings
+        _cadViewport = cadViewport
+        _unit = If(globalSettings.ActiveProject Is Nothing OrElse globalSettings.ActiveProject.Metric, Unit.Meters, Unit.Feet)
+        wireframeImporterList = New BindingList(Of WireframeFileImporter)
+        wireframesGrid.AddBindingColumn(My.Resources.UI_Strings.str_File_Name, NameOf(WireframeFileImporter.FileName), False, True)
+        wireframesGrid.AddBindingColumn(My.Resources.UI_Strings.str_Name, NameOf(WireframeFileImporter.Name), True)
+        wireframesGrid.AddSelectionColumn(My.Resources.UI_Strings.str_Units, NameOf(WireframeFileImporter.FileUnits),
+                                          {Tuple.Create(Of String, Object)("m", Unit.Meters), Tuple.Create(Of String, Object)("ft", Unit.Feet)})
+        wireframesGrid.AddColorColumn(My.Resources.UI_Strings.str_Color, NameOf(WireframeFileImporter.Color), True)
+        wireframesGrid.DataSource = wireframeImporterList
+        SetUpButtonTooptips()
+        AllowDrop = True
+        AddHandler DragEnter, AddressOf Form_DragEnter
+        AddHandler DragDrop, AddressOf Form_DragDrop
+        AddHandler HelpButtonClicked, AddressOf ImportWireframes_HelpRequested
+    End Sub
+
+    ''' <summary>
     ''' constructor for the Form that also adds the given wireframe files to the import list
     ''' </summary>
     ''' <param name="globalSettings"></param>

@@ -46,18 +46,18 @@ Partial Class LegendForm
         'AddNewEntryButton
         '
         Me.AddNewEntryButton.BeginGroup = True
-        Me.AddNewEntryButton.Image = My.Resources.StdIcons.cells_row_add_32x32
+        Me.AddNewEntryButton.Image = My.Resources.Resources.cells_row_add_32x32
         Me.AddNewEntryButton.Name = "AddNewEntryButton"
         Me.AddNewEntryButton.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.AddNewEntryButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("AddNewEntryButton.SuperTooltip"), resources.GetString("AddNewEntryButton.SuperTooltip1"), resources.GetString("AddNewEntryButton.SuperTooltip2"), My.Resources.StdIcons.cells_row_add_32x32, CType(resources.GetObject("AddNewEntryButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("AddNewEntryButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.AddNewEntryButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("AddNewEntryButton.SuperTooltip"), resources.GetString("AddNewEntryButton.SuperTooltip1"), resources.GetString("AddNewEntryButton.SuperTooltip2"), My.Resources.Resources.cells_row_add_32x32, CType(resources.GetObject("AddNewEntryButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("AddNewEntryButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         resources.ApplyResources(Me.AddNewEntryButton, "AddNewEntryButton")
         '
         'DeleteSelectedEntryButton
         '
-        Me.DeleteSelectedEntryButton.Image = My.Resources.StdIcons.cells_row_delete_32x32
+        Me.DeleteSelectedEntryButton.Image = My.Resources.Resources.cells_row_delete_32x32
         Me.DeleteSelectedEntryButton.Name = "DeleteSelectedEntryButton"
         Me.DeleteSelectedEntryButton.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.DeleteSelectedEntryButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("DeleteSelectedEntryButton.SuperTooltip"), resources.GetString("DeleteSelectedEntryButton.SuperTooltip1"), resources.GetString("DeleteSelectedEntryButton.SuperTooltip2"), My.Resources.StdIcons.cells_row_delete_32x32, CType(resources.GetObject("DeleteSelectedEntryButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("DeleteSelectedEntryButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.DeleteSelectedEntryButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("DeleteSelectedEntryButton.SuperTooltip"), resources.GetString("DeleteSelectedEntryButton.SuperTooltip1"), resources.GetString("DeleteSelectedEntryButton.SuperTooltip2"), My.Resources.Resources.cells_row_delete_32x32, CType(resources.GetObject("DeleteSelectedEntryButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("DeleteSelectedEntryButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         resources.ApplyResources(Me.DeleteSelectedEntryButton, "DeleteSelectedEntryButton")
         '
         'PanelEx1
@@ -121,7 +121,7 @@ Partial Class LegendForm
         '
         Me.btn_DropDown.AutoExpandOnClick = True
         Me.btn_DropDown.BeginGroup = True
-        Me.btn_DropDown.Image = My.Resources.StdIcons.settings_options_24x24
+        Me.btn_DropDown.Image = My.Resources.Resources.settings_options_24x24
         Me.btn_DropDown.Name = "btn_DropDown"
         Me.btn_DropDown.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.btn_TrailingZero})
         resources.ApplyResources(Me.btn_DropDown, "btn_DropDown")

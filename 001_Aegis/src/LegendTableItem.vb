@@ -7,7 +7,7 @@ Public Class LegendTableItem
     Inherits CustomTableItem
 
     Public Const LEGEND_PROPERTY_IDENTIFIER As String = "Legend"
-    Dim m_Version As Integer = calmeZo.Aegis.Base.Version.CurrentVersion
+    Dim m_Version As Integer = calmeZo.Aegis.Base.Version.MostRecent
 
     Public Overrides Sub ReadFromStream(inputStream As System.IO.Stream)
         MyBase.ReadFromStreamAndReadHeaders(inputStream, GetType(LegendTableHeader))

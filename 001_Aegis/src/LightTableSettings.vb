@@ -169,7 +169,7 @@ Public Class LightTableSettings
         Dim ms As MemoryStream = New MemoryStream()
         ' Cloning round-trips through Write and Read, so the clone holds only what is
         ' serialized. A new field must be added to both methods or clones will drop it.
-        Write(ms, Base.Version.NotSavedInAFile)
+        Write(ms, Base.Version.MostRecent)
         ' Rewind so Read starts at the version number that Write put first.
         ms.Seek(0, SeekOrigin.Begin)
         Return New LightTableSettings(ms)

@@ -233,12 +233,12 @@ Public Class LineReportItem
     ''' The value is accepted and ignored. Drawing depends only on the points, the style and the
     ''' arrow settings.
     ''' </summary>
-    Public Overridable WriteOnly Property Blast As Blast
+    Public Overridable WriteOnly Property Blast As Blast Implements IReportItem.Blast
         Set(value As Blast)
         End Set
     End Property
 
-    Public Overridable ReadOnly Property Context As IReportItem.ItemContext
+    Public Overridable ReadOnly Property Context As IReportItem.ItemContext Implements IReportItem.Context
         Get
             Return IReportItem.ItemContext.None
         End Get
@@ -278,7 +278,7 @@ Public Class LineReportItem
         End If
     End Sub
 
-    Public Overridable WriteOnly Property Index As Integer
+    Public Overridable WriteOnly Property Index As Integer Implements IReportItem.Index
         Set(value As Integer)
         End Set
     End Property
@@ -292,7 +292,7 @@ Public Class LineReportItem
 
     End Sub
 
-    Public Overridable ReadOnly Property MeasureRequired As Boolean
+    Public Overridable ReadOnly Property MeasureRequired As Boolean Implements IReportItem.MeasureRequired
         Get
             Return False
         End Get
@@ -301,48 +301,48 @@ Public Class LineReportItem
 #End Region
 
 
-    Public Overridable WriteOnly Property PageReference As ReportPage
+    Public Overridable WriteOnly Property PageReference As ReportPage Implements IReportItem.PageReference
         Set(value As ReportPage)
         End Set
     End Property
 
-    Public Overridable WriteOnly Property Project As Project
+    Public Overridable WriteOnly Property Project As Project Implements IReportItem.Project
         Set(value As Project)
         End Set
     End Property
 
-    Public Overridable WriteOnly Property ReportSettings As ReportSettings
+    Public Overridable WriteOnly Property ReportSettings As ReportSettings Implements IReportItem.ReportSettings
         Set(value As ReportSettings)
         End Set
     End Property
 
-    Public Overridable WriteOnly Property RingSet As RingSet
+    Public Overridable WriteOnly Property RingSet As RingSet Implements IReportItem.RingSet
         Set(value As RingSet)
         End Set
     End Property
 
-    Public Overridable WriteOnly Property Scenario As Scenario
+    Public Overridable WriteOnly Property Scenario As Scenario Implements IReportItem.Scenario
         Set(value As Scenario)
         End Set
     End Property
 
-    Public Overridable WriteOnly Property Page As Integer
+    Public Overridable WriteOnly Property Page As Integer Implements IReportItem.Page
         Set(value As Integer)
         End Set
     End Property
 
-    Public Overridable WriteOnly Property PageCount As Integer
+    Public Overridable WriteOnly Property PageCount As Integer Implements IReportItem.PageCount
         Set(value As Integer)
         End Set
     End Property
 
-    Public ReadOnly Property PropertySettingsList As List(Of PropertySettings)
+    Public ReadOnly Property PropertySettingsList As List(Of PropertySettings) Implements IReportItem.PropertySettingsList
         Get
             Return _propertySettingsList
         End Get
     End Property
 
-    Protected Overridable Sub ReadFromStream(inputStream As IO.Stream)
+    Protected Overridable Sub ReadFromStream(inputStream As IO.Stream) Implements IReportItem.ReadFromStream
         Dim reader As IO.BinaryReader
         Dim version As Integer
         Dim pointCount As Integer
@@ -444,7 +444,7 @@ Public Class LineReportItem
 
 #Region "IItemDescriptor"
 
-    Public Overridable ReadOnly Property ItemName As String
+    Public Overridable ReadOnly Property ItemName As String Implements IReportItem.ItemName
         Get
             Return My.Resources.UI_Strings.str_Line_Item
         End Get

@@ -17,7 +17,7 @@ Public Class LocalizableDescriptionAttribute
 	''' Resource keys given to this attribute are looked up in UI_Strings, so each key must
 	''' exist in that resource file.
 	''' </summary>
-	Protected Overrides ReadOnly Property ResourceManager As Resources.ResourceManager
+	Protected Overrides ReadOnly Property ResourceManager As Global.System.Resources.ResourceManager
 		Get
 			Return My.Resources.UI_Strings.ResourceManager
 		End Get

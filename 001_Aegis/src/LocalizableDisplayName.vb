@@ -15,7 +15,7 @@ Public Class LocalizableDisplayName
 	''' This override points the lookup at UI_Strings, so every key passed to the constructor
 	''' must exist there.
 	''' </summary>
-	Protected Overrides ReadOnly Property ResourceManager As Resources.ResourceManager
+	Protected Overrides ReadOnly Property ResourceManager As Global.System.Resources.ResourceManager
 		Get
 			Return My.Resources.UI_Strings.ResourceManager
 		End Get

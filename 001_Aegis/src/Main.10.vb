@@ -102,12 +102,12 @@ Partial Public Class Main
                 MessageBoxDefaultButton.Button1)
         If result = DialogResult.Retry Then
 
-            GetLogger().Debug("Retry selected. Transparent Licensing set to false. Checking if MEDE is running")
+            Logger.Debug("Retry selected. Transparent Licensing set to false. Checking if MEDE is running")
 
             AegisLicenseManager.MilarexVulcanLicenseManager.UseMilarexLicensing(False)
         Else
 
-            GetLogger().Debug("Cancel selected.")
+            Logger.Debug("Cancel selected.")
 
             ' The save runs before Close so the project is written while the form and its data
             ' still exist.
@@ -142,8 +142,8 @@ Partial Public Class Main
     ''' </summary>
     Private Sub AegisLicense_BlockPrivileges(Optional enable As Boolean = True)
 
-        GetLogger().Debug("AegisLicense_BlockPrivileges: {@enable}", enable)
-        GetLogger().Debug("Enable or disable all controls.")
+        Logger.Debug("AegisLicense_BlockPrivileges: {@enable}", enable)
+        Logger.Debug("Enable or disable all controls.")
 
         ' enable the controls.
         ControlsEnabled = True
@@ -153,7 +153,7 @@ Partial Public Class Main
         ' While locked, the Ctrl+S and Ctrl+Shift+S bindings are removed so the keyboard
         ' cannot reach the save commands that are disabled below.
         If enable Then
-            GetLogger().Debug("Disabling the project tree.")
+            Logger.Debug("Disabling the project tree.")
 
             ' disable all view dependent menu items.
             DisableAnalyser()
@@ -173,32 +173,32 @@ Partial Public Class Main
 
             ' These log lines read both current licenses without null checks, so they need
             ' currentSettings, License and both licenses to be set before an unlock call.
-            GetLogger().Debug("Block Designer Model Views: {blocked}", currentSettings.License.CurrentDesignerLicense.BlockModelView)
-            GetLogger().Debug("Block Analyser Scenario Comparisons: {blocked}", currentSettings.License.CurrentAnalyzerLicense.Comparisons)
-            GetLogger().Debug("Advanced Isosurfaces: {enabled}", currentSettings.License.CurrentAnalyzerLicense.AdvancedIsosurface)
+            Logger.Debug("Block Designer Model Views: {blocked}", myu.License.CurrentDesignerLicense.BlockModelView)
+            Logger.Debug("Block Analyser Scenario Comparisons: {blocked}", myu.License.CurrentAnalyzerLicense.Comparisons)
+            Logger.Debug("Advanced Isosurfaces: {enabled}", myu.License.CurrentAnalyzerLicense.AdvancedIsosurface)
 
             ' Each feature setter runs only when its license object exists. Otherwise the
             ' feature keeps its previous state.
-            If currentSettings?.License?.CurrentDesignerLicense IsNot Nothing Then
+            If myu?.License?.CurrentDesignerLicense IsNot Nothing Then
 
                 ' Am I viewing the block model?
-                SetBlockModelEnabled(currentSettings.License.CurrentDesignerLicense.BlockModelView)
+                SetBlockModelEnabled(myu.License.CurrentDesignerLicense.BlockModelView)
             End If
 
-            If currentSettings?.License?.CurrentAnalyzerLicense IsNot Nothing Then
+            If myu?.License?.CurrentAnalyzerLicense IsNot Nothing Then
 
-                SetScenarioComparisons(currentSettings.License.CurrentAnalyzerLicense.Comparisons)
+                SetScenarioComparisons(myu.License.CurrentAnalyzerLicense.Comparisons)
             End If
 
-            If currentSettings?.License?.CurrentAnalyzerLicense IsNot Nothing Then
+            If myu?.License?.CurrentAnalyzerLicense IsNot Nothing Then
 
-                SetAdvancedIsoSurfaces(currentSettings.License.CurrentAnalyzerLicense.AdvancedIsosurface)
+                SetAdvancedIsoSurfaces(myu.License.CurrentAnalyzerLicense.AdvancedIsosurface)
             End If
         End If
 
         ' Every Adjust method receives the same flag, with True meaning locked, so one call
         ' moves the whole ribbon into the same state.
-        GetLogger().Debug("Update Main Form Ribbon Controls Feature Access.")
+        Logger.Debug("Update Main Form Ribbon Controls Feature Access.")
         AdjustAegisShareBasedOnUserPriviliges(enable)
         AdjustModuleOperationsBasedOnUserPrivileges(enable)
         AdjustViewOperationsBasedOnUserPrivileges(enable)
@@ -212,11 +212,11 @@ Partial Public Class Main
 
         ' Runs after all the Adjust calls so the status control and license state reflect the
         ' final control states. A null License is passed through as is.
-        licenseStatusControl.UpdateCurrentLicense(currentSettings?.License)
+        licenseStatusControl.UpdateCurrentLicense(myu?.License)
         RefreshLicenseState()
 
         ' Set the read only or edit enabled states for all action bars.
-        GetLogger().Debug("Set all the ribbon main bars to read only: {readonlymode}", enable)
+        Logger.Debug("Set all the ribbon main bars to read only: {readonlymode}", enable)
     End Sub
 
     ''' <summary>
@@ -227,9 +227,9 @@ Partial Public Class Main
     ''' </summary>
     Private Sub AdjustRibbonControlsBasedOnUserPriviliges(toggle As Boolean)
 
-        GetLogger().Debug("AdjustRibbonControlsBasedOnUserPriviliges {toggle}")
+        Logger.Debug("AdjustRibbonControlsBasedOnUserPriviliges {toggle}")
 
-        Dim analyzerLicenseAlreadyBorrowedByViewer = currentSettings.HasAnalyzerLicense
+        Dim analyzerLicenseAlreadyBorrowedByViewer = myu.HasAnalyzerLicense
         btn_borrow_analyzer.Enabled = Not analyzerLicenseAlreadyBorrowedByViewer AndAlso Not toggle
         btn_borrow_analyzer.Image = If(toggle, My.Resources.Borrow_Licenses_key_16x16, My.Resources.Borrow_Licenses_16x16)
         btn_return_analyzer.Enabled = analyzerLicenseAlreadyBorrowedByViewer AndAlso Not toggle
@@ -247,7 +247,7 @@ Partial Public Class Main
         btn_automatically_on_startup.Enabled = Not toggle
 
         btn_read_only.Enabled = Not toggle
-        GetLogger().Debug("Setting up the read only or edit enabled states for Help.")
+        Logger.Debug("Setting up the read only or edit enabled states for Help.")
     End Sub
 
     ''' <summary>
@@ -257,13 +257,13 @@ Partial Public Class Main
     ''' </summary>
     Private Sub AdjustAnalyzeOperationsBasedOnUserPriviliges(toggle As Boolean)
 
-        GetLogger().Debug("AdjustAnalyzeOperationsBasedOnUserPriviliges {toggle}")
+        Logger.Debug("AdjustAnalyzeOperationsBasedOnUserPriviliges {toggle}")
         ' Evaluates to False when License is Nothing, so the If expressions below never
         ' dereference a null license.
-        Dim allowFields = currentSettings?.License IsNot Nothing AndAlso currentSettings.License.AllowFields
-        Dim allowAdvancedCosting = currentSettings?.License IsNot Nothing AndAlso currentSettings.License.AllowAdvancedCosting
+        Dim allowFields = myu?.License IsNot Nothing AndAlso myu.License.AllowFields
+        Dim allowAdvancedCosting = myu?.License IsNot Nothing AndAlso myu.License.AllowAdvancedCosting
 
-        btn_break_workbook.Enabled = Not toggle AndAlso currentSettings?.License IsNot Nothing AndAlso currentSettings.License.AllowBreak
+        btn_break_workbook.Enabled = Not toggle AndAlso myu?.License IsNot Nothing AndAlso myu.License.AllowBreak
         btn_break_workbook.Image = If(toggle, My.Resources.break_workbook_locked_48x48, My.Resources.break_workbook_48x48)
 
         ' The image follows only toggle, not the license flag, so a button can be disabled by
@@ -275,7 +275,7 @@ Partial Public Class Main
         btn_create_field.Enabled = If(toggle, False, allowFields)
         btn_create_field.Image = If(toggle, My.Resources.field_add_locked_32x32, My.Resources.field_add_32x32)
 
-        btn_analyzer_advanced_isosurface.Enabled = Not toggle AndAlso currentSettings?.License IsNot Nothing AndAlso currentSettings.License.AllowAdvancedIsosurface
+        btn_analyzer_advanced_isosurface.Enabled = Not toggle AndAlso myu?.License IsNot Nothing AndAlso myu.License.AllowAdvancedIsosurface
         btn_analyzer_advanced_isosurface.Image = If(toggle, My.Resources.advanced_isosurface_locked_32x32, My.Resources.advanced_isosurface_32x32)
 
         btn_scenario_costs.Enabled = If(toggle, False, allowAdvancedCosting)
@@ -287,7 +287,7 @@ Partial Public Class Main
         btn_cost_model_manager.Enabled = If(toggle, False, allowAdvancedCosting)
         btn_cost_model_manager.Image = If(toggle, My.Resources.cost_models_manager_locked_48x48, My.Resources.cost_models_manager_48x48)
 
-        GetLogger().Debug("Analyze operations updated.")
+        Logger.Debug("Analyze operations updated.")
     End Sub
 
     ''' <summary>
@@ -295,11 +295,11 @@ Partial Public Class Main
     ''' </summary>
     Private Sub AdjustDesignOperationsBasedOnUserPriviliges(toggle As Boolean)
 
-        GetLogger().Debug("AdjustDesignOperationsBasedOnUserPriviliges {toggle}")
+        Logger.Debug("AdjustDesignOperationsBasedOnUserPriviliges {toggle}")
         mq_surface_manager.AllowEdit = Not toggle
         mq_Workbook_Manager.AllowEdit = Not toggle
         mq_Layer_manager.AllowEdit = Not toggle
-        GetLogger().Debug("Design operations updated.")
+        Logger.Debug("Design operations updated.")
     End Sub
 
     ''' <summary>
@@ -308,12 +308,12 @@ Partial Public Class Main
     ''' </summary>
     Private Sub AdjustVoidOperationsBasedOnUserPriviliges(toggle As Boolean)
 
-        GetLogger().Debug("AdjustVoidOperationsBasedOnUserPriviliges {toggle}")
+        Logger.Debug("AdjustVoidOperationsBasedOnUserPriviliges {toggle}")
         mq_ThreeD_Void_Manager.AllowEdit = Not toggle
         mq_void_model_Manager.AllowEdit = Not toggle
         mq_ThreeD_Ore_Manager.AllowEdit = Not toggle
         mq_Ore_model_Manager.AllowEdit = Not toggle
-        GetLogger().Debug("Void and ore managers updated.")
+        Logger.Debug("Void and ore managers updated.")
     End Sub
 
     ''' <summary>
@@ -321,7 +321,7 @@ Partial Public Class Main
     ''' </summary>
     Private Sub AdjustManageDatabasesBasedOnUserPriviliges(toggle As Boolean)
 
-        GetLogger().Debug("AdjustManageDatabasesBasedOnUserPriviliges {toggle}")
+        Logger.Debug("AdjustManageDatabasesBasedOnUserPriviliges {toggle}")
         MineDatabaseButton.Enabled = Not toggle
 
         MineDatabaseButton.Image = If(toggle, My.Resources.mine_database_key_48x48, My.Resources.mine_database_48x48)
@@ -339,7 +339,7 @@ Partial Public Class Main
         DetonatorDatamanagementButton.Enabled = Not toggle
         DetonatorDatamanagementButton.Image = If(toggle, My.Resources.detonator_database_key_48x48, My.Resources.detonator_database_48x48)
 
-        GetLogger().Debug("[Manage Databases] Mines, Drill Rig, Rocks, Host Rock, and Explosives databases.")
+        Logger.Debug("[Manage Databases] Mines, Drill Rig, Rocks, Host Rock, and Explosives databases.")
     End Sub
 
     ''' <summary>
@@ -348,7 +348,7 @@ Partial Public Class Main
     ''' </summary>
     Private Sub AdjustAegisShareBasedOnUserPriviliges(toggle As Boolean)
 
-        GetLogger().Debug("AdjustAegisShareBasedOnUserPriviliges {toggle}")
+        Logger.Debug("AdjustAegisShareBasedOnUserPriviliges {toggle}")
         newProjectMainMenuItem.Enabled = Not toggle
 
         newProjectMainMenuItem.Image = If(toggle, My.Resources.project_new_lock_24x24, My.Resources.project_new_24x241)
@@ -369,7 +369,7 @@ Partial Public Class Main
         EmailProjectAndTemplatesMenuItem.Enabled = Not toggle
         ExportAllTemplatesMenuItem.Enabled = Not toggle
 
-        GetLogger().Debug("Share operations updated.")
+        Logger.Debug("Share operations updated.")
     End Sub
 
     ''' <summary>
@@ -378,7 +378,7 @@ Partial Public Class Main
     ''' </summary>
     Private Sub AdjustModuleOperationsBasedOnUserPrivileges(toggle As Boolean)
 
-        GetLogger().Debug("AdjustModuleOperationsBasedOnUserPrivileges {toggle}")
+        Logger.Debug("AdjustModuleOperationsBasedOnUserPrivileges {toggle}")
 
         ImportWireframesButton.Enabled = Not toggle
         ImportWireframesButton.Image = If(toggle, My.Resources.mesh_import_key_48x48, My.Resources.mesh_import_48x48)
@@ -422,7 +422,7 @@ Partial Public Class Main
         MeshWeldButton.Enabled = Not toggle
         MeshWeldButton.Image = If(toggle, My.Resources.mesh_clean_key_48x48, My.Resources.mesh_clean_48x48)
 
-        GetLogger().Debug("Create Polygons Map Section.")
+        Logger.Debug("Create Polygons Map Section.")
     End Sub
 
 #End Region ' Disabling MEDE Methods

@@ -11,7 +11,7 @@ Partial Public Class Main
 
 #Region " Methods "
     Private Sub SetRibbonButtonAvailability(busy As Boolean)
-        log.Debug("Scenario busy: ")
+        Logger.Debug("Scenario busy: ")
         addScenarioButton.Enabled = Not busy
         ' While busy, each button shows its Key image, and it shows the normal image when idle.
         ' Keep Enabled and Image changes paired for every button.
@@ -60,11 +60,11 @@ Partial Public Class Main
         ImportSurveyedHolesButton.Enabled = Not busy
         ' This button and BlockModelEvaluationButton use 48x48 images. The others use 32x32.
         ImportSurveyedHolesButton.Image = If(busy, My.Resources.Survey_Data_Import_Key_48x48, My.Resources.Survey_Data_Import_48x48)
-        log.Debug("Ring busy: ")
+        Logger.Debug("Ring busy: ")
     End Sub
 
     Private Sub SetRibbonButtonAvailability1(busy As Boolean)
-        log.Debug("Block Model busy (this will have no effect!): ")
+        Logger.Debug("Block Model busy (this will have no effect!): ")
         importBlockModelButton.Enabled = Not busy
         importBlockModelButton.Image = If(busy, My.Resources.Block_model_import_key_32x32, My.Resources.Block_model_import_32x32)
         BlockModelEvaluationButton.Enabled = Not busy
@@ -74,11 +74,11 @@ Partial Public Class Main
         ' This button's image comes from GetMenuImage with the enabled state rather than a
         ' separate Key image. The legend combo box has no image to swap.
         ClearSelectedLegendButton.Image = My.Resources.delete_16x16.GetMenuImage(Not busy)
-        log.Debug("Blast busy: ")
+        Logger.Debug("Blast busy: ")
     End Sub
 
     Private Sub SetRibbonButtonAvailability2(busy As Boolean)
-        log.Debug("Compare busy: ")
+        Logger.Debug("Compare busy: ")
         btn_manage_blasts.Enabled = Not busy
         btn_manage_blasts.Image = If(busy, My.Resources.Blast_Manage_Key_32x32, My.Resources.Blast_Manage_32x32)
         btn_edit_blast_plan_view_timing.Enabled = Not busy
@@ -97,11 +97,11 @@ Partial Public Class Main
         assignMeshToBlastButton.Image = If(busy, My.Resources.Mesh_Add_Key_32x32, My.Resources.Mesh_Add_32x32)
         deleteBreakCavityButton.Enabled = Not busy
         deleteBreakCavityButton.Image = If(busy, My.Resources.Mesh_Delete_Key_32x32, My.Resources.Mesh_Delete_32x32)
-        log.Debug("1st Mine Area busy: ")
+        Logger.Debug("1st Mine Area busy: ")
     End Sub
 
     Private Sub Lansaren_Label_Click(sender As Object, e As EventArgs)
-        log.Debug("Lansaren_Label_Click called")
+        Logger.Debug("Lansaren_Label_Click called")
 
         ' Exit maps to Abort, Exit Later to No and Cancel to Cancel. Only these three results are
         ' handled below.
@@ -120,7 +120,7 @@ Partial Public Class Main
 
         Select Case msb.Result
             Case ButtonPressed.No, ButtonPressed.Abort
-                log.Debug("MsBoxResults.No")
+                Logger.Debug("MsBoxResults.No")
                 ' Exit and Exit Later both clear ReadOnlyModeOnStartup, so the next start runs
                 ' licensed. The null-conditional skips this when there is no manager or no
                 ' settings.
@@ -130,15 +130,15 @@ Partial Public Class Main
                 ' Only Exit closes the main form now. Exit Later keeps the current session in
                 ' read-only mode until restart.
                 If msb.Result = ButtonPressed.Abort Then
-                    log.Debug("Application.Exit-ing")
+                    Logger.Debug("Application.Exit-ing")
                     Me.Close()
                 End If
             Case ButtonPressed.Cancel
-                log.Debug("Msbr: ")
+                Logger.Debug("Msbr: ")
                 ' Cancel leaves the startup setting untouched.
                 Return
         End Select
-        log.Debug("MsBoxResults.No")
+        Logger.Debug("MsBoxResults.No")
     End Sub
 
     Private Sub AegisLicensingManager_UpdateComplete()
@@ -156,7 +156,7 @@ Partial Public Class Main
     End Sub
 
     Private Sub AegisLicensingManager_FormClosed(sender As Object, e As EventArgs)
-        log.Debug("Connection diagnosis form closed")
+        Logger.Debug("Connection diagnosis form closed")
         ' Pairs with the AddHandler in ShowConnectionDiagnosisForm. Each call there creates a new
         ' form and subscribes once, so each form is detached here when it closes.
         RemoveHandler connectionDiagnosisForm.FormClosed, AddressOf AegisLicensingManager_FormClosed
@@ -173,7 +173,7 @@ Partial Public Class Main
     End Sub
 
     Private Sub AutomaticallyClaimLicense()
-        log.Debug("Checking out Aegis license...")
+        Logger.Debug("Checking out Aegis license...")
         ' Automatic renewal is switched on before any claim is made.
         calmeZo.Licensing.Common.Base.Settings.Instance.AutomaticallyRenewLicenses = True
         ' A claim happens only when no license is held, so repeated calls do not claim a second
@@ -185,16 +185,16 @@ Partial Public Class Main
         ' run here can affect the check below.
         System.Windows.Forms.Application.DoEvents()
         If pendingLicenseRefresh Then
-            log.Debug("Globals.IsDebug = False")
+            Logger.Debug("Globals.IsDebug = False")
             ' The flag is cleared before the refresh, so one request leads to one refresh.
             pendingLicenseRefresh = False
             RefreshLicensedFeatures(True, False)
         End If
-        log.Debug("Claimed Aegis license")
+        Logger.Debug("Claimed Aegis license")
     End Sub
 
     Private Sub ShowConnectionDiagnosisForm()
-        log.Debug("Creating new connection diagnosis form")
+        Logger.Debug("Creating new connection diagnosis form")
         connectionDiagnosisForm = New AegisLicensingConnectionDiagnosisForm(licenseManager)
         AddHandler connectionDiagnosisForm.FormClosed, AddressOf AegisLicensingManager_FormClosed
         ' The owner is whichever form is active, so the dialog sits above another open dialog
@@ -202,7 +202,7 @@ Partial Public Class Main
         ' blocks, and FormClosed fires before it returns, so the closed handler has already run
         ' when "Done" is logged.
         connectionDiagnosisForm.ShowDialog(If(Form.ActiveForm IsNot Nothing, Form.ActiveForm, Me))
-        log.Debug("Done")
+        Logger.Debug("Done")
     End Sub
 
     Protected Overridable Sub OnGlobalSettingsPropertyChanged(sender As Object, e As PropertyChangedEventArgs)
@@ -213,10 +213,10 @@ Partial Public Class Main
             Return
         End If
 
-        log.Debug("Is this using licensing?")
-        log.Debug("Properties.Settings.UseLicensing", licenseManager?.License)
+        Logger.Debug("Is this using licensing?")
+        Logger.Debug("Properties.Settings.UseLicensing", licenseManager?.License)
         Me.Invoke(New MethodInvoker(AddressOf OnGlobalUsingPropertyChanged))
-        log.Debug("exit")
+        Logger.Debug("exit")
     End Sub
 
     Private Sub AegisLicensingManager_UsersConcurrentGroupLimitReached(sender As Object, e As SimpleMessageEventArgs)

@@ -47,7 +47,7 @@ Partial Public Class Main
                 'Must disable the trigger as a single optional project license dongle can have two different keys and when we insert a new dongle they both get detected and this can result in infinite loops
                 AegisLicenseManager.DongleLicenseManager.AegisDongleLicenseRetrievedFromClient(dongleMessageForm.CurrentKey, Nothing)
             Else
-                mym_log.Error("No valid license so exiting Aegis")
+                Logger.Error("No valid license so exiting Aegis")
                 ' Saving comes before Close, which ends the main window.
                 If e.SaveProject Then
                     Save()
@@ -63,13 +63,13 @@ Partial Public Class Main
     Private Sub mys_AegisKeyStateDetected(sender As Object, e As AegisKeyStateEventArgs)
 
         Dim mym_key As IAegisKeyState = e.KeyState
-        mym_log.Debug("Checking the Aegis dongle state.")
+        Logger.Debug("Checking the Aegis dongle state.")
 
         If Not mym_key Is Nothing AndAlso mym_key.IsDonglePresent Then
             ' An expired dongle is only logged. No notification is shown and the trial check is
             ' skipped.
             If mym_key.IsExpired Then
-                mym_log.Error("The Aegis dongle has expired.")
+                Logger.Error("The Aegis dongle has expired.")
                 Exit Sub
             End If
 
@@ -103,7 +103,7 @@ Partial Public Class Main
 
             End If
         Else
-            mym_log.Error("The Aegis dongle is not present.")
+            Logger.Error("The Aegis dongle is not present.")
         End If
     End Sub
 
@@ -165,7 +165,7 @@ Partial Public Class Main
     End Function
 
     Private Sub m_notify(ByVal param_mod_date As String)
-        NotificationManager.DisplaySingleFaddingNotification(My.Resources.UI_Strings.str_Aegis_License_Expiration_Pending, param_mod_date, ImageResources.AEGIS_48x48, Me)
+        NotificationManager.DisplaySingleFaddingNotification(My.Resources.UI_Strings.str_Aegis_License_Expiration_Pending, param_mod_date, My.Resources.Resources.AEGIS_48x48, Me)
 
     End Sub
 
@@ -180,11 +180,11 @@ Partial Public Class Main
     Private Sub __UnlockSynelinLicence()
 
         Try
-            AegisLicenseManager.SynelinLicenseManager.SynelinDesignerLicenseLock.Unlock()
+            AegisLicenseManager.DatamineLicenseManager.DatamineDesignerLicenseLock.Unlock()
 
         Catch ex As Exception
-            mym_log.Error(String.Format(My.Resources.UI_Strings.str_SYNOLOR_Licensing_Exception, ex.ToString))
-            mym_licensing_Exception(Me, New SimpleMessageEventArgs(ex.Message))
+            Logger.Error(String.Format(My.Resources.UI_Strings.str_SYNOLOR_Licensing_Exception, ex.ToString))
+            DisplayLicenseErrorMessage(Me, New SimpleMessageEventArgs(ex.Message))
             DisableAegis()
             AegisLicenseManager.HandleLicenseIssue()
         End Try
@@ -192,9 +192,9 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub mym_SynelinLicenseLockRequiredHandler(ByVal sender As Object, ByVal e As SynelinLicenseEventArgs)
-        mym_log.Debug("Main: SynelinLicenseLockRequired event start.")
-        Dim mym_dm_license As IDMLicense = e.SynelinLicense
+    Private Sub mym_SynelinLicenseLockRequiredHandler(ByVal sender As Object, ByVal e As DatamineLicenseEventArgs)
+        Logger.Debug("Main: SynelinLicenseLockRequired event start.")
+        Dim mym_dm_license As IDMLicense = e.DatamineLicense
 
         Try
 
@@ -203,57 +203,57 @@ Partial Public Class Main
             mym_dm_license.Lock(Me.Handle, DmLicense.AegisFeature.Designer)
 
             If Not mym_dm_license.Locked Then
-                mym_log.Debug("Failed to lock the license")
+                Logger.Debug("Failed to lock the license")
                 ' Controls are turned off before HandleLicenseIssue runs.
                 DisableAegis()
                 AegisLicenseManager.HandleLicenseIssue()
             Else
-                mym_log.Debug("license was locked")
-                AegisLicenseManager.SynelinLicenseManager.SetupAegisDesignerLicense()
+                Logger.Debug("license was locked")
+                AegisLicenseManager.DatamineLicenseManager.SetupAegisDesignerLicense()
             End If
 
         Catch ex As Exception
-            mym_log.Error(ex, "Could not restore license")
-            mym_licensing_Exception(Me, New SimpleMessageEventArgs(ex.Message))
-            mym_log.Error("Disable Aegis")
+            Logger.Error(ex, "Could not restore license")
+            DisplayLicenseErrorMessage(Me, New SimpleMessageEventArgs(ex.Message))
+            Logger.Error("Disable Aegis")
             DisableAegis()
-            mym_log.Error("Request Details")
+            Logger.Error("Request Details")
             AegisLicenseManager.HandleLicenseIssue()
         End Try
 
 
-        mym_log.Debug("Main: SynelinLicenseLockRequired event end.")
+        Logger.Debug("Main: SynelinLicenseLockRequired event end.")
 
     End Sub
 
 
-    Private Sub mym_SynelinAnalyzerLicenseLockRequiredHandler(ByVal sender As Object, ByVal e As SynelinLicenseEventArgs)
-        mym_log.Debug("Main: SynelinAnalyzerLicenseLockRequired event start.")
-        Dim mym_dm_license As IDMLicense = e.SynelinLicense
+    Private Sub mym_SynelinAnalyzerLicenseLockRequiredHandler(ByVal sender As Object, ByVal e As DatamineLicenseEventArgs)
+        Logger.Debug("Main: SynelinAnalyzerLicenseLockRequired event start.")
+        Dim mym_dm_license As IDMLicense = e.DatamineLicense
 
         Try
-            mym_log.Debug("Looking for an analyzer")
+            Logger.Debug("Looking for an analyzer")
 
             ' If no analyzer is found, nothing changes and the current analyzer state stays as it
             ' is.
             If mym_dm_license.Find(Me.Handle, DmLicense.AegisFeature.Analyzer) Then
 
 
-                If ProgressForm.Instance IsNot Nothing Then ProgressForm.Instance.StatusMessage = My.Resources.UI_Strings.str_Attempting_to_Lock_an_Analyzer
-                mym_log.Debug("Found an analyzer")
+                If Global.ad.Main.Main5 IsNot Nothing Then Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_Attempting_to_Lock_an_Analyzer
+                Logger.Debug("Found an analyzer")
                 mym_dm_license.Lock(Me.Handle, DmLicense.AegisFeature.Analyzer)
-                mym_log.Debug("Analyzer was locked")
+                Logger.Debug("Analyzer was locked")
 
 
-                If ProgressForm.Instance IsNot Nothing Then ProgressForm.Instance.StatusMessage = My.Resources.UI_Strings.str_Analyzer_License_Locked
-                AegisLicenseManager.SynelinLicenseManager.ActivateAnalyzer()
+                If Global.ad.Main.Main5 IsNot Nothing Then Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_Analyzer_License_Locked
+                AegisLicenseManager.DatamineLicenseManager.ActivateAnalyzer()
 
             End If
 
 
         Catch ex As Exception
-            mym_log.Error(ex, "Could not restore license")
-            mym_licensing_Exception(Me, New SimpleMessageEventArgs(ex.Message))
+            Logger.Error(ex, "Could not restore license")
+            DisplayLicenseErrorMessage(Me, New SimpleMessageEventArgs(ex.Message))
 
             ' must set to safe defaults
             Dim mym_safe_Designer_license As New AegisLicense.DesignerOptions With {
@@ -268,22 +268,22 @@ Partial Public Class Main
         End Try
 
 
-        mym_log.Debug("Main: SynelinLicenseLockRequired event end.")
+        Logger.Debug("Main: SynelinLicenseLockRequired event end.")
 
     End Sub
 
     Public Sub DisableAegis()
-        mym_log.Debug("Disabling Aegis")
+        Logger.Debug("Disabling Aegis")
 
         ControlsEnabled = False
         DisableAnalyser()
 
-        mym_log.Debug("Aegis disabled.")
+        Logger.Debug("Aegis disabled.")
 
     End Sub
 
     Public Sub DisableAnalyser()
-        mym_log.Debug("Disable the analyzers.")
+        Logger.Debug("Disable the analyzers.")
 
         ' Nothing passed for a Boolean parameter becomes False.
         mys_Comparisons(Nothing)
@@ -291,7 +291,7 @@ Partial Public Class Main
         mym_AllowCustomFields(False)
 
 
-        mym_log.Debug("Analyzer functionality disabled.")
+        Logger.Debug("Analyzer functionality disabled.")
 
 
     End Sub
@@ -303,7 +303,7 @@ Partial Public Class Main
     Private Sub mym_LicenseRetrieved()
         If Me.InvokeRequired = True Then
             'THis will run it on the UI thread so change below wwill not kif this not called on the UI thread
-            Me.Invoke(New AegisMethodInvokation(AddressOf LicenseRetrievedHandler))
+            Me.Invoke(New MethodInvoker(AddressOf mys_HandleLicenseRetrieved))
         Else
             mys_HandleLicenseRetrieved()
             'License Retrieved event handler starts from here on the UI thread
@@ -314,14 +314,14 @@ Partial Public Class Main
     'License Retrieved event handler starts from here
     Private Sub mys_HandleLicenseRetrieved()
 
-        mym_log.Debug("Starting LicenseRetrieved event handler.")
+        Logger.Debug("Starting LicenseRetrieved event handler.")
 
         Dim currentLicense As AegisLicense = Nothing
 
         currentLicense = myu.License
 
         ' Any other license type, such as Dongle, hides the licensing tab and the analyzer bar.
-        If (AegisLicenseManager.LicenseType = LicenseFileType.LicenseType.Designer) OrElse
+        If (AegisLicenseManager.LicenseType = LicenseFileType.LicenseType.Aegis) OrElse
                         (AegisLicenseManager.LicenseType = LicenseFileType.LicenseType.Basic) OrElse
                         (AegisLicenseManager.LicenseType = LicenseFileType.LicenseType.None) OrElse
                         (AegisLicenseManager.LicenseType = LicenseFileType.LicenseType.SpecificModel) OrElse
@@ -349,7 +349,7 @@ Partial Public Class Main
         btn_automatically_on_startup.Enabled = LicenseEnabled
         btn_borrow_designer.Enabled = Not LicenseEnabled
 
-        mym_log.Debug("Looking for Aegis license")
+        Logger.Debug("Looking for Aegis license")
         ControlsEnabled = True
         Me.TabbedDocumentEnabled = True
 
@@ -359,7 +359,7 @@ Partial Public Class Main
         ' Both cases disable the analyzers.
         If Not currentLicense?.CurrentAnalyzerLicense Is Nothing Then
             'Analyzer license exists
-            mym_log.Debug("Found an analyzer license")
+            Logger.Debug("Found an analyzer license")
 
             mys_Comparisons(currentLicense.CurrentAnalyzerLicense.Comparisons)
             mys_AdvancedIsosurfaces(currentLicense.CurrentAnalyzerLicense.AdvancedIsosurface)
@@ -369,7 +369,7 @@ Partial Public Class Main
 
 
         Else
-            mym_log.Debug("No analyzer license was enabled.")
+            Logger.Debug("No analyzer license was enabled.")
 
             DisableAnalyser()
         End If
@@ -378,17 +378,17 @@ Partial Public Class Main
         ' This lets pending window messages run so the changes paint. Other queued handlers may
         ' therefore run before this method returns.
         Application.DoEvents()
-        mym_log.Debug("Completed handling of an analyzer being detected.")
+        Logger.Debug("Completed handling of an analyzer being detected.")
 
     End Sub
 
     Private Sub mys_AutoFit(ByVal param_io_enabled As Boolean)
-        mym_log.Debug("mys_AutoFit with  param_io_enabled as {param_io_enabled}", param_io_enabled)
+        Logger.Debug("mys_AutoFit with  param_io_enabled as {param_io_enabled}", param_io_enabled)
         m_ApplyAutoFit(param_io_enabled)
     End Sub
 
     Private Sub mys_SimulationCase(ByVal param_io_enabled As Boolean)
-        mym_log.Debug("TransientToolEnablesHandling Hander with  param_io_enabled as {param_io_enabled}", param_io_enabled)
+        Logger.Debug("TransientToolEnablesHandling Hander with  param_io_enabled as {param_io_enabled}", param_io_enabled)
         m_ApplySimulationCase(param_io_enabled)
 
     End Sub
@@ -396,13 +396,13 @@ Partial Public Class Main
 #Region " Appearance "
 
     Private Sub mys_Comparisons(ByVal param_io_enabled As Boolean)
-        mym_log.Debug("mys_Comparisons with  param_io_enabled as {param_io_enabled}", param_io_enabled)
+        Logger.Debug("mys_Comparisons with  param_io_enabled as {param_io_enabled}", param_io_enabled)
     End Sub
 
     Private Sub mys_AdvancedIsosurfaces(ByVal param_io_enabled As Boolean)
 
 
-        mym_log.Debug("mys_SetAdvancedIsosurfaces with  param_io_enabled as {param_io_enabled}", param_io_enabled)
+        Logger.Debug("mys_SetAdvancedIsosurfaces with  param_io_enabled as {param_io_enabled}", param_io_enabled)
         m_ApplyAdvancedIsosurfaces(param_io_enabled)
 
 
@@ -411,7 +411,7 @@ Partial Public Class Main
 
     Private Sub mym_AllowCustomFields(ByVal param_io_enabled As Boolean)
 
-        mym_log.Debug("mym_AllowCustomFields Hander with  param_io_enabled as {param_io_enabled}", param_io_enabled)
+        Logger.Debug("mym_AllowCustomFields Hander with  param_io_enabled as {param_io_enabled}", param_io_enabled)
         m_ApplyCustomFields(param_io_enabled)
     End Sub
 
@@ -428,20 +428,20 @@ Partial Public Class Main
     Private Sub mys_RedoStartupDisplay(Optional param_io_initial As Boolean = True, Optional param_io_restart As Boolean = False)
         'Called whenever one of the project tree events is complete.
         If Not param_io_restart Then
-            mym_log.Information("Entering mys_RedoStartupDisplay() ...")
+            Logger.Information("Entering mys_RedoStartupDisplay() ...")
         Else
-            mym_log.Information("Entering mys_RedoStartupDisplay(false) ...")
+            Logger.Information("Entering mys_RedoStartupDisplay(false) ...")
         End If
 
 
-        If Not ProgressForm.Instance Is Nothing Then ProgressForm.Instance.StatusMessage = My.Resources.UI_Strings.str_Launching_Aegis
+        If Not Global.ad.Main.Main5 Is Nothing Then Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_Launching_Aegis
         ' Element 0 is the executable path, so the loop below starts at 1.
         Dim args As String() = Environment.GetCommandLineArgs
         ' The progress form is refreshed and messages are pumped so it repaints after composition
         ' is switched off.
         If myu.Theme.DisableAeroOnStartup Then
             DwmEnableComposition(False)
-            If Not ProgressForm.Instance Is Nothing Then ProgressForm.Instance.Refresh()
+            If Not Global.ad.Main.Main5 Is Nothing Then Global.ad.Main.Main5.Refresh()
             Application.DoEvents()
         End If
         ' A restart always shows the landing page and ignores the command line.
@@ -456,7 +456,7 @@ Partial Public Class Main
                 'Only attempt to open it if it is an Aegis project file.
                 If IO.File.Exists(pth) AndAlso String.Compare(IO.Path.GetExtension(pth), ProjectConstants.ProjectFileExtension, ignoreCase:=True) = 0 Then
                     Dim tmpfname As String = pth
-                    If ProgressForm.Instance IsNot Nothing Then ProgressForm.Instance.StatusMessage = My.Resources.UI_Strings.str_Loading_Project
+                    If Global.ad.Main.Main5 IsNot Nothing Then Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_Loading_Project
                     Try
                         myu.ActiveProject = Project.LoadFromFile(tmpfname, Me, myu)
                     Catch ex As calmeZo.Aegis.Base.Exceptions.NewerReleaseOfAegisException
@@ -501,14 +501,14 @@ Partial Public Class Main
 
         ' Dongle expiry and trial reminders run after the landing page or project is shown, so
         ' they appear over it.
-        If AegisLicenseManager.LicenseType = LicenseFileType.LicenseType.Dongle Then
+        If AegisLicenseManager.LicenseType = LicenseFileType.LicenseType.Pantherware Then
             mys_AegisKeyStateDetected(Me, New AegisKeyStateEventArgs(AegisLicenseManager.DongleLicenseManager.AegisDongleKeyState))
         End If
 
         If param_io_restart = True Then
-            mym_log.Information("Exiting mys_RedoStartupDisplay(false).")
+            Logger.Information("Exiting mys_RedoStartupDisplay(false).")
         Else
-            mym_log.Debug("Exiting mys_RedoStartupDisplay().")
+            Logger.Debug("Exiting mys_RedoStartupDisplay().")
         End If
     End Sub
 

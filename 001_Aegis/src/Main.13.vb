@@ -18,10 +18,6 @@ Partial Public Class Main
 
 #Region " Private Variables "
 
-    Private longSectionActiveItem As DevComponents.DotNetBar.DockContainerItem
-    Private planViewActiveItem As DevComponents.DotNetBar.DockContainerItem
-    Private holeLayoutActiveItem As DevComponents.DotNetBar.DockContainerItem
-    Private stopeLayoutActiveItem As DevComponents.DotNetBar.DockContainerItem
 
     Private myScenarioActive As Scenario
 
@@ -41,51 +37,51 @@ Partial Public Class Main
     End Sub
 
     Private Sub ApplyAllowAnalyzer(allowAnalyzer As Boolean)
-        log.Debug("", allowAnalyzer)
+        Logger.Debug("", allowAnalyzer)
         Me.ProjectTreeControl.AllowAnalyzer = allowAnalyzer
-        log.Debug("")
+        Logger.Debug("")
     End Sub
 
     Private Sub ApplyIsosurfaceActiveButtonVisiblePreference(isosurfaceActive As Boolean)
-        log.Debug("Apply track cursor's visibility = {0}", isosurfaceActive)
+        Logger.Debug("Apply track cursor's visibility = {0}", isosurfaceActive)
         ' The button is created once, the first time this runs with True. Later calls only toggle
         ' Enabled. False before creation does nothing, and the button is never removed.
         If isosurfaceActive AndAlso myIsosurfaceActiveButton Is Nothing Then
-            log.Debug("Dynamically create track cursor active button")
+            Logger.Debug("Dynamically create track cursor active button")
             myIsosurfaceActiveButton = New DevComponents.DotNetBar.ButtonItem("dynamicCreatedIsosurfaceActiveButton", My.Resources.UI_Strings.str_Use_advanced_isosurface_generation)
-            AddHandler myIsosurfaceActiveButton.Click, AddressOf Me.myIsosurfaceActiveButtonClick
+            AddHandler myIsosurfaceActiveButton.Click, AddressOf Me.ShowAdvancedIsoSurfaceTool
             Me.Blast_IsosurfaceActiveButton.SubItems.Add(myIsosurfaceActiveButton)
         ElseIf myIsosurfaceActiveButton IsNot Nothing Then
-            log.Debug("Apply track cursor's visibility = {0} to current active button", isosurfaceActive)
+            Logger.Debug("Apply track cursor's visibility = {0} to current active button", isosurfaceActive)
             myIsosurfaceActiveButton.Enabled = isosurfaceActive
         End If
 
-        log.Debug("track cursor is invisible")
+        Logger.Debug("track cursor is invisible")
 
 
     End Sub
 
     Private Sub ApplyBlockModelRibbonVisibility(visible As Boolean)
-        log.Debug("", visible)
+        Logger.Debug("", visible)
         Me.blockModelRibbonChunk.Visible = visible
         If visible Then
-            log.Debug("")
+            Logger.Debug("")
         End If
         ' The field ribbon is hidden whatever value is passed.
         Me.BlockModelFieldRibbonChunk.Visible = False
-        log.Debug("")
+        Logger.Debug("")
     End Sub
 
     Private Sub ApplyBlockModelEvaluationVisibility(visible As Boolean)
-        log.Debug("", visible)
+        Logger.Debug("", visible)
         ' When evaluation is unavailable, the chunk is hidden regardless of the requested
         ' visibility.
         If ApplicationState.IsBlockModelEvaluationAvailable() Then
             If visible Then
-                log.Debug("")
+                Logger.Debug("")
             End If
             Me.BlockModelEvaluationChunk.Visible = visible
-            log.Debug("")
+            Logger.Debug("")
         Else
             Me.BlockModelEvaluationChunk.Visible = False
         End If
@@ -256,7 +252,7 @@ Partial Public Class Main
             If Not (Me.mySelectedRing Is value) Then
                 Me.mySelectedRing = value
 
-                Me.holeLayoutActiveItem.Text = If(Me.mySelectedRing Is Nothing, My.Resources.UI_Strings.str_Hole_Layout_View, String.Format(My.Resources.UI_Strings.str_Hole_Layout_View1, Me.mySelectedRing.Id))
+                Me.mxq.Text = If(Me.mySelectedRing Is Nothing, My.Resources.UI_Strings.str_Hole_Layout_View, String.Format(My.Resources.UI_Strings.str_Hole_Layout_View1, Me.mySelectedRing.Id))
 
                 ' A ring missing from the combo leaves the previous item selected.
                 If Me.mySelectedRing IsNot Nothing Then
@@ -313,9 +309,9 @@ Partial Public Class Main
 
                 Me.mySelectedRingSet = value
 
-                Me.stopeLayoutActiveItem.Text = If(Me.mySelectedRingSet Is Nothing, My.Resources.UI_Strings.str_Stope_Layout_Table, My.Resources.UI_Strings.str_Stope_Layout_Table1 & Me.mySelectedRingSet.ID)
-                Me.planViewActiveItem.Text = If(Me.mySelectedRingSet Is Nothing, My.Resources.UI_Strings.str_Plan_View, My.Resources.UI_Strings.str_Plan_View1 & Me.mySelectedRingSet.ID)
-                Me.longSectionActiveItem.Text = If(Me.mySelectedRingSet Is Nothing, My.Resources.UI_Strings.str_Long_Section_View, My.Resources.UI_Strings.str_Long_Section_View1 & Me.mySelectedRingSet.ID)
+                Me.mxs.Text = If(Me.mySelectedRingSet Is Nothing, My.Resources.UI_Strings.str_Stope_Layout_Table, My.Resources.UI_Strings.str_Stope_Layout_Table1 & Me.mySelectedRingSet.ID)
+                Me.mxp.Text = If(Me.mySelectedRingSet Is Nothing, My.Resources.UI_Strings.str_Plan_View, My.Resources.UI_Strings.str_Plan_View1 & Me.mySelectedRingSet.ID)
+                Me.mxo.Text = If(Me.mySelectedRingSet Is Nothing, My.Resources.UI_Strings.str_Long_Section_View, My.Resources.UI_Strings.str_Long_Section_View1 & Me.mySelectedRingSet.ID)
 
                 ' The loop does not stop at the first match, so the last item tagged with the set
                 ' wins. If no item matches a non-null set, the previous selection stays.
@@ -409,7 +405,7 @@ Partial Public Class Main
     Private Sub ringSetComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ringSetComboBox.SelectedIndexChanged
         ' This runs before the early exit, so the button is updated even when the selection is
         ' ignored.
-        Me.EnableRibbonButton(Me.Blast_AddNewBlastButton, Me.mySelectedRingSet IsNot Nothing, False)
+        Me.SetToolbarButtonState(Me.Blast_AddNewBlastButton, Me.mySelectedRingSet IsNot Nothing, False)
         ' This throws if GlobalSettings or its ActiveProject is Nothing. Changes made while a
         ' different scenario is active, or with no ComboItem selected (such as after Items.Clear),
         ' are ignored.

@@ -56,7 +56,7 @@ Partial Public Class Main
             AnalyzerOptions.UpdateCurrentBlast(_activeBlast)
             ' Ribbon state depends on both the active scenario and the active blast, so it is
             ' refreshed here too.
-            UpdateRibbonStates(_activeScenario)
+            BuildActiveBlastCombobox(_activeScenario)
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("ActiveBlast"))
         End Set
     End Property
@@ -83,14 +83,14 @@ Partial Public Class Main
     End Property
 
     Private Sub OnBlastCollectionChanged(sender As Object, e As EventArgs)
-        UpdateRibbonStates(_activeScenario)
+        BuildActiveBlastCombobox(_activeScenario)
     End Sub
 
     Private Sub Blasts_ElementPropertyChanged(sender As Object, e As PropertyChangedEventArgs)
         Select Case e.PropertyName
             ' Of the blast properties, only IsExportable affects the ribbon.
             Case NameOf(Blast.IsExportable)
-                UpdateRibbonStates(_activeScenario)
+                BuildActiveBlastCombobox(_activeScenario)
         End Select
     End Sub
 
@@ -135,11 +135,11 @@ Partial Public Class Main
             Return
         End If
         ' Scenario buttons need at least one scenario, an active scenario and write access.
-        UpdateScenarioImportExportButtons(_scenarios.Count >= 1 AndAlso _activeScenario IsNot Nothing AndAlso controller.ReadOnlyMode = False)
+        UpdateScenarioImportExportButtons(_scenarios.Count >= 1 AndAlso _activeScenario IsNot Nothing AndAlso myu.ReadOnlyMode = False)
         PopulateScenarioComboBoxes()
         ' Drops the ring set selection once that set is no longer in _ringSets.
-        If _selectedRingSet IsNot Nothing AndAlso Not _ringSets.Contains(_selectedRingSet) Then SelectedRingSet = Nothing
-        For Each scen As Scenario In controller.ActiveProject.Scenarios
+        If mySelectedRingSet IsNot Nothing AndAlso Not myRingSets.Contains(mySelectedRingSet) Then SelectedRingSet = Nothing
+        For Each scen As Scenario In myu.ActiveProject.Scenarios
             If scen.GetRingSetCount > 0 Then Exit Sub
         Next
     End Sub
@@ -170,7 +170,7 @@ Partial Public Class Main
         comboBox.Items.Clear()
 
         Using gr As Graphics = Me.CreateGraphics
-            For Each scen As Scenario In controller.ActiveProject.Scenarios
+            For Each scen As Scenario In myu.ActiveProject.Scenarios
                 Dim i As New ComboItem(scen.ID)
                 Dim szf As SizeF = gr.MeasureString(scen.ID, comboBox.ComboBoxEx.Font)
                 Dim w As Single = szf.Width
@@ -190,7 +190,7 @@ Partial Public Class Main
 
     Private Sub UpdateScenarioImportExportButtons(ByVal value As Boolean)
         ' Delete also needs more than one scenario, so it stays disabled while only one exists.
-        SetToolbarButtonState(deleteScenarioButton, If(_scenarios IsNot Nothing AndAlso _scenarios.Count > 1 AndAlso controller.ReadOnlyMode = False, value, False), False)
+        SetToolbarButtonState(deleteScenarioButton, If(_scenarios IsNot Nothing AndAlso _scenarios.Count > 1 AndAlso myu.ReadOnlyMode = False, value, False), False)
         SetToolbarButtonState(cloneScenarioButton, value, False)
         SetToolbarButtonState(ImportScenariosButton, value, False)
         SetToolbarButtonState(addScenarioReportButton, value, False)
@@ -199,14 +199,14 @@ Partial Public Class Main
     Private Sub SetToolbarButtonState(ByVal item As BaseItem, ByVal enabled As Boolean, Optional ByVal ignoreReadOnly As Boolean = False)
         ' In read-only mode no button changes unless ignoreReadOnly is True. Buttons keep whatever
         ' state they already had.
-        If controller.ReadOnlyMode AndAlso Not ignoreReadOnly Then Return
-        If _ribbonReady Then
+        If myu.ReadOnlyMode AndAlso Not ignoreReadOnly Then Return
+        If _controls_enabled Then
             item.Enabled = enabled
             Return
         End If
         ' Before the ribbon is ready, states are queued per item. A later call for the same item
         ' replaces the earlier one.
-        _pendingItemStates(item) = enabled
+        _disabled_bar_items(item) = enabled
     End Sub
 
     Public Property BlockModelFillOpacity() As Double
@@ -218,10 +218,10 @@ Partial Public Class Main
             _blockModelFillOpacity = value
             ' The field is stored before this guard. A set that arrives while the slider is being
             ' written still keeps its value, but skips the slider write and PropertyChanged.
-            If isUpdatingOpacity Then Return
-            isUpdatingOpacity = True
-            blockModelOpacitySlider.Value = Math.Max(0, Math.Min(255, CInt(_blockModelFillOpacity * 127.5 + 1 - Math.Sqrt(1 - _blockModelLineOpacity) * 127.5)))
-            isUpdatingOpacity = False
+            If _blockModelOpacitySliderChanging Then Return
+            _blockModelOpacitySliderChanging = True
+            blockModelOpacitySlider.Value = rSystem.Math.Max(0, rSystem.Math.Min(255, CInt(_blockModelFillOpacity * 127.5 + 1 - rSystem.Math.Sqrt(1 - _blockModelLineOpacity) * 127.5)))
+            _blockModelOpacitySliderChanging = False
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("BlockModelFillOpacity"))
         End Set
     End Property
@@ -234,57 +234,57 @@ Partial Public Class Main
             If _blockModelLineOpacity = value Then Return
             _blockModelLineOpacity = value
             ' Same re-entrancy guard as the fill setter. Both setters share isUpdatingOpacity.
-            If isUpdatingOpacity Then Return
-            isUpdatingOpacity = True
-            blockModelOpacitySlider.Value = Math.Max(0, Math.Min(255, CInt(_blockModelFillOpacity * 127.5 + 1 - Math.Sqrt(1 - _blockModelLineOpacity) * 127.5)))
-            isUpdatingOpacity = False
+            If _blockModelOpacitySliderChanging Then Return
+            _blockModelOpacitySliderChanging = True
+            blockModelOpacitySlider.Value = rSystem.Math.Max(0, rSystem.Math.Min(255, CInt(_blockModelFillOpacity * 127.5 + 1 - rSystem.Math.Sqrt(1 - _blockModelLineOpacity) * 127.5)))
+            _blockModelOpacitySliderChanging = False
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("BlockModelLineOpacity"))
         End Set
     End Property
     ''' <summary>
     ''' Add slotpattern to selected ring
     ''' </summary>
-    Private Sub GallerySlotPattern_PropertiesClicked(ByVal sender As Object, ByVal e As GalleryBuilder2(Of UUBase.Common.Core.SlotPattern).GalleryEvent)
-        Dim ring As RingEntity = controller.ActiveProject.ActiveScenario.ActiveRingSet.SelectedRing
+    Private Sub OnSetActiveSlotPattern(ByVal sender As Object, ByVal e As GalleryBuilder2(Of UUBase.Common.Core.SlotPattern).GalleryEvent)
+        Dim ring As RingEntity = myu.ActiveProject.ActiveScenario.ActiveRingSet.SelectedRing
         ' A ring passed in the event tag overrides the active ring set's selected ring.
         If e.Tag IsNot Nothing Then
             ring = DirectCast(e.Tag, RingEntity)
         End If
-        If ring Is Nothing OrElse controller Is Nothing Then Return
-        controller.Actions.AddSlotToRing(Me, ring, e.Item)
+        If ring Is Nothing OrElse myu Is Nothing Then Return
+        myu.Actions.AddSlotToRing(Me, ring, e.Item)
     End Sub
     ''' <summary>
     ''' Edit slotpattern
     ''' </summary>
-    Private Sub GallerySlotPattern_NewItemClicked(ByVal sender As Object, ByVal e As GalleryBuilder2(Of UUBase.Common.Core.SlotPattern).GalleryEvent)
-        Me.ShowChildForm(New SlotPatternEditor3(controller, e.Item))
+    Private Sub OnItemNewOrEditInvoked(ByVal sender As Object, ByVal e As GalleryBuilder2(Of UUBase.Common.Core.SlotPattern).GalleryEvent)
+        Me.ShowChildForm(New SlotPatternEditor3(myu, e.Item))
     End Sub
 
     Private Sub LegendGallery_PropertiesClicked(ByVal sender As Object, ByVal e As GalleryBuilder2(Of UUBase.Common.Core.Legend).GalleryEvent)
-        Me.ShowChildForm(New LegendForm(controller, e.Item))
+        Me.ShowChildForm(New LegendForm(myu, e.Item))
     End Sub
     Private Sub LegendGallery_ItemClicked(ByVal sender As Object, ByVal e As GalleryBuilder2(Of UUBase.Common.Core.Legend).GalleryEvent)
         ' Assigns a copy so later edits to the project legend leave the gallery item unchanged.
-        controller.ActiveProject.Legend = e.Item.Clone
+        myu.ActiveProject.Legend = e.Item.Clone
     End Sub
-    Private Sub ReportGallery_PropertiesClicked(ByVal sender As Object, ByVal e As GalleryBuilder2(Of Report).GalleryEvent)
+    Private Sub On_ReportGallery_ItemSelected(ByVal sender As Object, ByVal e As GalleryBuilder2(Of Report).GalleryEvent)
         If e.Item.Type = Report.ReportType.ProjectReport Then
             Dim prj As Project = DirectCast(e.Tag, Project)
             ' Comparisons are brought up to date before the project report is built from them.
             If Not prj.ComparisonsUpToDate Then
 
-                Dim updater As New ComparisonUpdateProgress(controller, Nothing)
+                Dim updater As New ComparisonUpdateProgress(myu, Nothing)
                 updater.ShowDialog(Me)
 
             End If
             ' The report wraps a clone of the template, so the gallery template is not modified.
             ' The report is disposed once the editor call returns.
             Using rpt As New Report(e.Item.Clone, prj)
-                OpenBinaryReportInEditor(BinaryReport.ApplyReportTemplate(rpt, prj), controller, Nothing, Nothing, Nothing, Me)
+                OpenBinaryReportInEditor(BinaryReport.ApplyReportTemplate(rpt, prj), myu, Nothing, Nothing, Nothing, Me)
             End Using
         ElseIf e.Item.Type = Report.ReportType.RingSetReport Then
 
-            Dim rs As RingSet = controller.ActiveProject.ActiveScenario.ActiveRingSet
+            Dim rs As RingSet = myu.ActiveProject.ActiveScenario.ActiveRingSet
             ' A ring set in the tag takes precedence over the active ring set.
             If e.Tag IsNot Nothing AndAlso TypeOf e.Tag Is RingSet Then
                 rs = DirectCast(e.Tag, RingSet)
@@ -297,17 +297,17 @@ Partial Public Class Main
 
             If rs IsNot Nothing Then
                 Using rpt As New Report(e.Item.Clone, rs)
-                    OpenBinaryReportInEditor(BinaryReport.ApplyReportTemplate(rpt, rs), controller, ActiveScenario, rs, Nothing, Me)
+                    OpenBinaryReportInEditor(BinaryReport.ApplyReportTemplate(rpt, rs), myu, ActiveScenario, rs, Nothing, Me)
                 End Using
             End If
         ElseIf e.Item.Type = Report.ReportType.BlastReport Then
-            Dim b As Blast = controller.ActiveProject.ActiveScenario.ActiveBlast
+            Dim b As Blast = myu.ActiveProject.ActiveScenario.ActiveBlast
             If e.Tag IsNot Nothing AndAlso TypeOf e.Tag Is Blast Then b = DirectCast(e.Tag, Blast)
             Using rpt As New Report(e.Item.Clone, b)
-                OpenBinaryReportInEditor(BinaryReport.ApplyReportTemplate(rpt, b), controller, ActiveScenario, Nothing, b, Me)
+                OpenBinaryReportInEditor(BinaryReport.ApplyReportTemplate(rpt, b), myu, ActiveScenario, Nothing, b, Me)
             End Using
         ElseIf e.Item.Type = Report.ReportType.ScenarioReport Then
-            Dim s As Scenario = controller.ActiveProject.ActiveScenario
+            Dim s As Scenario = myu.ActiveProject.ActiveScenario
 
             If e.Tag IsNot Nothing AndAlso TypeOf e.Tag Is Scenario Then
                 s = DirectCast(e.Tag, Scenario)
@@ -317,17 +317,17 @@ Partial Public Class Main
                 MessageBox.Show(My.Resources.UI_Strings.str_Sorry_the_selected_template_cannot_be1, My.Resources.UI_Strings.str_Cannot_Apply_Template, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Else
                 Using rpt As New Report(e.Item.Clone, s)
-                    OpenBinaryReportInEditor(BinaryReport.ApplyReportTemplate(rpt, s), controller, s, Nothing, Nothing, Me)
+                    OpenBinaryReportInEditor(BinaryReport.ApplyReportTemplate(rpt, s), myu, s, Nothing, Nothing, Me)
                 End Using
             End If
         End If
     End Sub
 
-    Private Sub ReportGallery_ReportNewOrEditClicked(ByVal sender As Object, ByVal e As ReportGalleryBuilder2.ReportNewOrEditEventArgs)
+    Private Sub On_ReportNewOrEditInvoked(ByVal sender As Object, ByVal e As ReportGalleryBuilder2.ReportNewOrEditEventArgs)
         ' With no item chosen, a blank report of the requested type is created.
         Dim selectedReport As Report = If(e.Item Is Nothing, New Report With {.Type = e.ReportType}, e.Item)
         ' The editor is not opened while the project holds objects that fail this check.
-        Dim result As OperationResult = Debugging.ProjectHealthChecks.CheckForNullDatabaseProducts(controller.ActiveProject)
+        Dim result As OperationResult = Debugging.ProjectHealthChecks.CheckForNullDatabaseProducts(myu.ActiveProject)
         If Not result.Pass Then
             TextBoxMessageForm.ShowMessage(Me, My.Resources.UI_Strings.str_Invalid_PrimingPoints_Text_Message, My.Resources.UI_Strings.str_Invalid_Objects_in_Project, result.Description)
             Return
@@ -335,21 +335,21 @@ Partial Public Class Main
         ' Without a tag, the editor gets the current active scenario, selected ring set and active
         ' blast.
         If e.Tag Is Nothing Then
-            Dim editor As New ReportEditor(controller, ActiveScenario, _selectedRingSet, ActiveBlast, selectedReport, Nothing)
+            Dim editor As New ReportEditor(myu, ActiveScenario, mySelectedRingSet, ActiveBlast, selectedReport, Nothing)
             editor.ShowDialog(Me)
         Else
             If selectedReport.Type = Report.ReportType.ProjectReport Then
                 ' Project reports need current comparisons before editing.
-                If Not controller.ActiveProject.ComparisonsUpToDate Then
-                    Dim updater As New ComparisonUpdateProgress(controller, Nothing)
+                If Not myu.ActiveProject.ComparisonsUpToDate Then
+                    Dim updater As New ComparisonUpdateProgress(myu, Nothing)
                     updater.ShowDialog(Me)
                 End If
-                Dim editor As New ReportEditor(controller, Nothing, Nothing, Nothing, selectedReport, Nothing)
+                Dim editor As New ReportEditor(myu, Nothing, Nothing, Nothing, selectedReport, Nothing)
                 editor.ShowDialog(Me)
             Else
                 ' A ring set or blast tag supplies its own scenario. Any other tag keeps the
                 ' active scenario, with neither ring set nor blast.
-                Dim scen As Scenario = controller.ActiveProject.ActiveScenario
+                Dim scen As Scenario = myu.ActiveProject.ActiveScenario
                 Dim blst As Blast = Nothing
 
                 Dim rs As RingSet = TryCast(e.Tag, RingSet)
@@ -361,7 +361,7 @@ Partial Public Class Main
                     blst = TryCast(e.Tag, Blast)
                     If blst IsNot Nothing Then scen = blst.Scenario
                 End If
-                Dim editor As New ReportEditor(controller, scen, rs, blst, selectedReport, Nothing)
+                Dim editor As New ReportEditor(myu, scen, rs, blst, selectedReport, Nothing)
                 editor.ShowDialog(Me)
             End If
         End If

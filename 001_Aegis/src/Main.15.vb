@@ -9,13 +9,6 @@ Imports UUBase
 Partial Public Class Main
     Inherits DevComponents.DotNetBar.Office2007RibbonForm
 
-    Dim mxf As StateManager
-    Dim mxg, mxh As StopeLayoutControl
-    Dim mxi As StopeLayoutGrid
-    Dim mxj As HoleLayoutControl
-    Dim mxk As HoleGridControl
-    Dim mxl As ChargeGrid
-    Dim mxm As PrimingPointGrid
     Dim mxn, mxo, mxp, mxq, mxr, mxs, mxt, mxu As DockContainerItem
     Dim mzk As Integer
 
@@ -36,12 +29,12 @@ Partial Public Class Main
     ''' Ctrl+Shift combinations below compare ModifierKeys for equality, so they fire only when
     ''' exactly Ctrl and Shift are held; adding Alt disables them.
     ''' </summary>
-    Private Sub Main_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Main_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.KeyCode = Keys.Escape Then
             ' Cancels the active interaction state, skipping the call when the null state is
             ' already current.
-            If Me.mxf.State IsNot NullState.getInstance Then
-                Me.mxf.ChangeState(Nothing)
+            If Me.StateManager.State IsNot NullState.getInstance Then
+                Me.StateManager.ChangeState(Nothing)
             End If
 
             ' Blast break-mesh brightness is reset only when the project has at least one CAD
@@ -100,7 +93,7 @@ Partial Public Class Main
             End If
         ElseIf e.KeyCode = Keys.D Then
             If Control.ModifierKeys = (Keys.Shift Or Keys.Control) AndAlso Me.myu IsNot Nothing AndAlso Not Me.myu.ReadOnlyMode Then
-                ShowChildForm(New NewDebugForm(Me.myu, Me.mxf, Me.CadViewport, Me.FlatFileRepository))
+                ShowChildForm(New NewDebugForm(Me.myu, Me.StateManager, Me.CadViewport, Me.FlatFileRepository))
             End If
         ElseIf e.KeyCode = Keys.H Then
             If Control.ModifierKeys = (Keys.Shift Or Keys.Control) Then
@@ -154,8 +147,8 @@ Partial Public Class Main
     Private Sub CadViewport_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CadViewport.MouseUp
         ' A right-click in the viewport cancels the active state, like Escape.
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            If Me.mxf.State IsNot NullState.getInstance Then
-                Me.mxf.ChangeState(Nothing)
+            If Me.StateManager.State IsNot NullState.getInstance Then
+                Me.StateManager.ChangeState(Nothing)
             End If
         End If
     End Sub
@@ -173,8 +166,8 @@ Partial Public Class Main
         DotNetBarManager1.CloseDockContainerItem(mxp)
 
         ' The plan control and its dock item are each created once and kept for reuse.
-        If mxh Is Nothing Then mxh = New StopeLayoutControl(Me.myu, Me, Me.mxf, StopeLayoutControl.ViewType.PlanView)
-        If mxp Is Nothing Then mxp = DotNetBarManager1.CreateDockContainerItem(mxh, My.Resources.UI_Strings.str_Plan_View, Nothing)
+        If StopeLayoutControl_other Is Nothing Then StopeLayoutControl_other = New StopeLayoutControl(Me.myu, Me, Me.StateManager, StopeLayoutControl.ViewType.PlanView)
+        If mxp Is Nothing Then mxp = DotNetBarManager1.CreateDockContainerItem(StopeLayoutControl_other, My.Resources.UI_Strings.str_Plan_View, Nothing)
         DotNetBarManager1.OpenDockContainerOnActive(mxp)
     End Sub
 
@@ -183,8 +176,8 @@ Partial Public Class Main
 
         ' The long-section view follows the same close, create-once, reopen pattern as the plan
         ' view.
-        If mxg Is Nothing Then mxg = New StopeLayoutControl(Me.myu, Me, Me.mxf, StopeLayoutControl.ViewType.LongSection)
-        If mxo Is Nothing Then mxo = DotNetBarManager1.CreateDockContainerItem(mxg, My.Resources.UI_Strings.str_Long_Section_View, Nothing)
+        If StopeLayoutControl Is Nothing Then StopeLayoutControl = New StopeLayoutControl(Me.myu, Me, Me.StateManager, StopeLayoutControl.ViewType.LongSection)
+        If mxo Is Nothing Then mxo = DotNetBarManager1.CreateDockContainerItem(StopeLayoutControl, My.Resources.UI_Strings.str_Long_Section_View, Nothing)
         DotNetBarManager1.OpenDockContainerOnActive(mxo)
     End Sub
 
@@ -192,29 +185,29 @@ Partial Public Class Main
         DotNetBarManager1.CloseDockContainerItem(mxq)
 
         ' The hole layout view follows the same close, create-once, reopen pattern.
-        If mxj Is Nothing Then mxj = New HoleLayoutControl(Me.myu, Me, Me.mxf)
-        If mxq Is Nothing Then mxq = DotNetBarManager1.CreateDockContainerItem(mxj, My.Resources.UI_Strings.str_Hole_Layout_View, Nothing)
+        If HoleLayoutControl Is Nothing Then HoleLayoutControl = New HoleLayoutControl(Me.myu, Me, Me.StateManager)
+        If mxq Is Nothing Then mxq = DotNetBarManager1.CreateDockContainerItem(HoleLayoutControl, My.Resources.UI_Strings.str_Hole_Layout_View, Nothing)
         DotNetBarManager1.OpenDockContainerOnActive(mxq)
     End Sub
 
     Private Sub DisplayStopeGridViewButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisplayStopeGridViewButton.Click
         ' Grid views are not closed first; their dock items are created once and reopened.
-        If mxs Is Nothing Then mxs = DotNetBarManager1.CreateDockContainerItem(mxi, My.Resources.UI_Strings.str_Stope_Layout_Table, Nothing)
+        If mxs Is Nothing Then mxs = DotNetBarManager1.CreateDockContainerItem(StopeLayoutGridControl, My.Resources.UI_Strings.str_Stope_Layout_Table, Nothing)
         DotNetBarManager1.OpenDockContainerOnActive(mxs)
     End Sub
 
     Private Sub DisplayRingGridViewButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisplayRingGridViewButton.Click
-        If mxr Is Nothing Then mxr = DotNetBarManager1.CreateDockContainerItem(mxk, My.Resources.UI_Strings.str_Holes2, Nothing)
+        If mxr Is Nothing Then mxr = DotNetBarManager1.CreateDockContainerItem(HoleGridControl, My.Resources.UI_Strings.str_Holes2, Nothing)
         DotNetBarManager1.OpenDockContainerOnActive(mxr)
     End Sub
 
     Private Sub btn_charge_grid_view_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_charge_grid_view.Click
-        If mxt Is Nothing Then mxt = DotNetBarManager1.CreateDockContainerItem(mxl, My.Resources.UI_Strings.str_Charges2, Nothing)
+        If mxt Is Nothing Then mxt = DotNetBarManager1.CreateDockContainerItem(ChargeGrid, My.Resources.UI_Strings.str_Charges2, Nothing)
         DotNetBarManager1.OpenDockContainerOnActive(mxt)
     End Sub
 
     Private Sub btn_priming_point_grid_view_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_priming_point_grid_view.Click
-        If mxu Is Nothing Then mxu = DotNetBarManager1.CreateDockContainerItem(mxm, My.Resources.UI_Strings.str_Priming_Points1, Nothing)
+        If mxu Is Nothing Then mxu = DotNetBarManager1.CreateDockContainerItem(PrimingPointGrid, My.Resources.UI_Strings.str_Priming_Points1, Nothing)
         DotNetBarManager1.OpenDockContainerOnActive(mxu)
     End Sub
 

@@ -28,7 +28,6 @@ Partial Public Class Main
   Inherits DevComponents.DotNetBar.Office2007RibbonForm
   Implements IParentForm, INotifyPropertyChanged
   '***********************GLOBAL VARIABLES****************************
-  Private _StateManager            As StateManager
 
 
   '***************************************************************
@@ -45,10 +44,6 @@ Partial Public Class Main
   Private DiagnosticsDockableWindow As DockContainerItem
   Private ProjectHeaders As BindingList(Of ProjectHeader)
   Private ChildForm As ChildFormSuperClass
-
-  Public Property ActiveScenario As Scenario
-
-  Public Property Scenarios As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of Scenario)
 
   ''' <summary>
   ''' Every preset starts by closing all dock containers, so it replaces the current layout instead
@@ -125,7 +120,7 @@ Partial Public Class Main
     CustomViewProvider.Add(customViewName, xml)
   End Sub
 
-  Private Sub CustomViewDeleteButton_Click(sender As System.Object, e As System.EventArgs)
+  Private Sub CustomViewDeleteButton_Click(sender As System.Object, e As System.EventArgs) Handles CustomViewDeleteButton.Click
     CustomViewProvider.DeleteSelectedItem()
     ' The deleted item was the selected one, so nothing is left to delete until another view is
     ' selected.
@@ -205,7 +200,7 @@ Partial Public Class Main
     Return action.Result
   End Function
 
-  Private Sub saveProjectMainMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles saveProjectMainMenuItem.Click
+  Private Sub saveProjectMainMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles saveProjectMainMenuItem.Click, Shortcut2.Click
     ' Missing settings or read-only mode make Save do nothing.
     If _GlobalSettings Is Nothing OrElse _GlobalSettings.ReadOnlyMode Then
       Exit Sub
@@ -214,7 +209,7 @@ Partial Public Class Main
     SaveAs()
   End Sub
 
-  Private Sub saveAsProjectMainMenuItem_Click(sender As System.Object, e As System.EventArgs)
+  Private Sub saveAsProjectMainMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles saveProjectAsMainMenuItem.Click
     If _GlobalSettings Is Nothing OrElse _GlobalSettings.ReadOnlyMode Then
       Exit Sub
     End If
@@ -288,8 +283,8 @@ Partial Public Class Main
 
     ' The active child form is closed before the file dialog opens. If that dialog is cancelled,
     ' the form stays closed and the current project stays loaded.
-    If Not _StateManager Is Nothing Then
-      _StateManager.CloseParentForm(_StateManager.getActiveMDIChildForm)
+    If Not StateManager Is Nothing Then
+      StateManager.CloseParentForm(StateManager.getActiveMDIChildForm)
     End If
 
     Dim FileName As String = ProjectFileDialogs.PromptUserToOpenProject(Me, _GlobalSettings.ActiveProject.Header.Location)
@@ -353,8 +348,8 @@ Partial Public Class Main
       LansarenService.AuthenticationService.ClearCredentials()
     End If
 
-    If Not _StateManager Is Nothing Then
-      _StateManager.CloseParentForm(_StateManager.getActiveMDIChildForm)
+    If Not StateManager Is Nothing Then
+      StateManager.CloseParentForm(StateManager.getActiveMDIChildForm)
     End If
 
     _GlobalSettings.ActiveProject = _GlobalSettings.CreateDefaultProject()
@@ -388,8 +383,8 @@ Partial Public Class Main
         LansarenService.AuthenticationService.ClearCredentials()
       End If
 
-      If Not _StateManager Is Nothing Then
-        _StateManager.CloseParentForm(_StateManager.getActiveMDIChildForm)
+      If Not StateManager Is Nothing Then
+        StateManager.CloseParentForm(StateManager.getActiveMDIChildForm)
       End If
 
       _GlobalSettings.ActiveProject = _GlobalSettings.CreateDefaultProject()
@@ -405,7 +400,7 @@ Partial Public Class Main
     ShowChildForm(New ImportWireframes(_GlobalSettings, CadViewport))
   End Sub
 
-  Private Sub LoadProjectFromRecentProjectItemClick(sender As System.Object, e As System.EventArgs)
+  Private Sub RecentProjectClicked(sender As System.Object, e As System.EventArgs)
     Dim item = DirectCast(sender, DevComponents.DotNetBar.BaseItem)
     ' The item's Tag holds the project file path and must not be Nothing.
     HandleLoadProjectFile(item.Tag.ToString)

@@ -37,8 +37,8 @@ Partial Public Class Main
 
         ' The active form is cleared before the extrusion form is created, and the same state
         ' manager is handed to that form.
-        mxf.SetActiveForm(Nothing)
-        ShowChildForm(New ExtrudeStopeAlongReferenceLine2(myu, CadViewport, mxf))
+        StateManager.SetActiveForm(Nothing)
+        ShowChildForm(New ExtrudeStopeAlongReferenceLine2(myu, CadViewport, StateManager))
     End Sub
 
     Private Sub ExtrudeButton_Click(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles ExtrudeButton.Click
@@ -79,10 +79,7 @@ Partial Public Class Main
         ShowChildForm(Rock)
     End Sub
 
-    ''' <summary>
-    ''' Has no Handles clause, so it runs only when attached with AddHandler.
-    ''' </summary>
-    Private Sub ExplosiveDataManagementButton_Click(ByVal Sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExplosiveDataManagementButton_Click(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles ExplosiveDataManagementButton.Click
         Dim ore As DBAdmin.MainForm
         Dim oExpl As UUBase.Common.Core.Explosive
         oExpl = Nothing
@@ -170,7 +167,7 @@ Partial Public Class Main
 #End Region
 
 
-    Private Sub BreakCalcMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BreakCalcMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_break_workbook.Click
         Dim mDockContainerItem As New DesignerBreakCalculatorDock(myu)
         ShowChildForm(mDockContainerItem)
     End Sub

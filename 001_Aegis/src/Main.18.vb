@@ -162,7 +162,7 @@ Partial Public Class Main
                     Case RingSetNode.EXPORT_HOLE_TOES_COMMAND
                         ExportHoleToes(aRingSet)
                     Case RingSetNode.EXPORT_STOPE_COMMAND
-                        ExportStope(aRingSet, aRingSet.ID)
+                        ExportStopeData(aRingSet, aRingSet.ID)
                     Case RingSetNode.DATAMINE_COMMAND
                         DoDatamine(aRingSet, aRingSet.ID)
                     Case RingSetNode.EXPORT_RING_POINTS_COMMAND
@@ -176,7 +176,7 @@ Partial Public Class Main
                     Case RingSetNode.EXPORT_CHARGE_POINTS
                         ExportChargePoints(aRingSet)
                     Case RingSetNode.UPLOAD_STOPE_TO_LANSAREN_COMMAND
-                        UploadStopeToLansaren(aRingSet)
+                        UploadToLansaren(aRingSet)
                     Case RingSetNode.EXPORT_LASER_LINES_AND_RING_MARKERS_COMMAND
                         ExportLaserLinesAndRingMarkers(aRingSet)
                     Case RingSetNode.EXPORT_RING_PIVOT_MARKERS_COMMAND
@@ -184,7 +184,7 @@ Partial Public Class Main
                     Case RingSetNode.ISOSURFACE_COMMAND
                         ShowChildForm(New IsosurfaceRingsForm(_globalSettings, aRingSet))
                     Case RingSetNode.RENAME_ALL_HOLES_COMMAND
-                        RenameAllHoles(aRingSet)
+                        RenameRingSetHoles(aRingSet)
                     Case RingSetNode.DELETE_MULTIPLE_RINGS_COMMAND
                         ShowChildForm(New DeleteMultipleRings(_globalSettings, False))
                     Case RingSetNode.CHANGE_SCENARIO_COMMAND
@@ -353,7 +353,7 @@ Partial Public Class Main
                     Case ProjectNode.METRIC_COMMAND
                         _globalSettings.ActiveProject.Metric = True
                     Case ProjectNode.ADD_SCENARIO_COMMAND
-                        AddNewScenarioToProject()
+                        CreateScenario()
                     Case ProjectNode.IMPERIAL_COMMAND
                         _globalSettings.ActiveProject.Metric = False
                     ' Any other action opens the project form.
@@ -559,12 +559,12 @@ Partial Public Class Main
                         ' This form is shown modeless, without ShowChildForm.
                         importRingsForm.Show()
                     Case ScenarioNode.APPLY_COST_MODEL
-                        ' The clicked scenario is made active first, because ApplyCostModel is
+                        ' The clicked scenario is made active first, because _apply_cost_dialog is
                         ' given no scenario.
                         _globalSettings.ActiveProject.ActiveScenario = DirectCast(e.Nodes(0), ScenarioNode).Scenario
-                        ApplyCostModel()
+                        _apply_cost_dialog()
                     Case ScenarioNode.REMOVE_COST_MODEL
-                        RemoveCostModel()
+                        _remove_cost_dialog()
                     Case ScenarioNode.BULK_OP_COMMAND
                         ShowChildForm(New BulkOpForm(_globalSettings, BulkOpForm.ContextLevel.Scenario))
                     Case Else
@@ -579,15 +579,15 @@ Partial Public Class Main
                         ' Each report command rehydrates a fresh Report, and Using disposes it
                         ' once the export returns.
                         Using hydratedReport As Report = aReportNode.BinaryReport.RehydrateReport()
-                            ExportTableOfReportsHandler(hydratedReport)
+                            RecoverTemplate(hydratedReport)
                         End Using
                     Case ReportNode.EXPORT_TABLE_DATA_COMMAND
                         Using hydratedReport As Report = aReportNode.BinaryReport.RehydrateReport()
-                            ExportTableOfDataHandler(hydratedReport, aReportNode.Scenario, aReportNode.RingSet, aReportNode.Blast)
+                            ExportFilterTableCsv(hydratedReport, aReportNode.Scenario, aReportNode.RingSet, aReportNode.Blast)
                         End Using
                     Case ReportNode.EXPORT_HOLE_TABLE_AND_RING_VIEW_DATA
                         Using hydratedReport As Report = aReportNode.BinaryReport.RehydrateReport()
-                            ExportHoleTableandSurfacesToZipHandler(hydratedReport, aReportNode.Scenario, aReportNode.RingSet, aReportNode.Blast)
+                            ExportFilterAndRingViewTableCsv(hydratedReport, aReportNode.Scenario, aReportNode.RingSet, aReportNode.Blast)
                         End Using
                     Case Else
                         If Me._globalSettings IsNot Nothing Then ' Implying this is for editing the Report page and not for running a report

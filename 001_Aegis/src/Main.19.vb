@@ -17,7 +17,7 @@ Partial Public Class Main
 
 #Region "Ringset menu items"
 
-    Private Sub DeleteActiveRingSet()
+    Private Sub DeleteActiveRingSet() Handles deleteRingSetButton.Click, DeleteActiveRingSetMenuItem.Click
 
         If myu.ActiveProject.ActiveScenario IsNot Nothing Then
 
@@ -140,18 +140,18 @@ Partial Public Class Main
     ''' </summary>
     Private Sub SetRingSetToolsButtonState(ByVal isEnabled As Boolean)
 
-        ndy(LockRingSet_Button, isEnabled, False)
-        ndy(addRingSetReportButton, isEnabled, False)
-        ndy(deleteRingSetButton, isEnabled, False)
-        ndy(BatchRenameRingsButton, isEnabled, False)
-        ndy(btn_active_drill, isEnabled, False)
-        ndy(exportRingSetToIREDESButton, isEnabled, False)
-        ndy(ringSetToolsButton, isEnabled, False)
-        ndy(moveRingsMenuItem, isEnabled, False)
-        ndy(changeHoleDiametersMenuItem, isEnabled, False)
-        ndy(appendRingsMenuItem, isEnabled, False)
-        ndy(DeleteMultipleRingsMenuItem, isEnabled, False)
-        ndy(drillParameters2Button, isEnabled, False)
+        SetToolbarButtonState(LockRingSet_Button, isEnabled, False)
+        SetToolbarButtonState(addRingSetReportButton, isEnabled, False)
+        SetToolbarButtonState(deleteRingSetButton, isEnabled, False)
+        SetToolbarButtonState(BatchRenameRingsButton, isEnabled, False)
+        SetToolbarButtonState(btn_active_drill, isEnabled, False)
+        SetToolbarButtonState(exportRingSetToIREDESButton, isEnabled, False)
+        SetToolbarButtonState(ringSetToolsButton, isEnabled, False)
+        SetToolbarButtonState(moveRingsMenuItem, isEnabled, False)
+        SetToolbarButtonState(changeHoleDiametersMenuItem, isEnabled, False)
+        SetToolbarButtonState(appendRingsMenuItem, isEnabled, False)
+        SetToolbarButtonState(DeleteMultipleRingsMenuItem, isEnabled, False)
+        SetToolbarButtonState(drillParameters2Button, isEnabled, False)
 
     End Sub
 
@@ -170,19 +170,19 @@ Partial Public Class Main
                 ' If the ringset has rings with locked holes then we disable the tools that can change the holes.
                 If ActiveRingSet.AllRingsContainLockedHoles Then
 
-                    ndy(Me.changeHoleDiametersMenuItem, False, False)
-                    ndy(Me.moveRingsMenuItem, False, False)
-                    ndy(Me.DeleteMultipleRingsMenuItem, False, False)
-                    ndy(Me.drillParameters2Button, False, False)
+                    SetToolbarButtonState(Me.changeHoleDiametersMenuItem, False, False)
+                    SetToolbarButtonState(Me.moveRingsMenuItem, False, False)
+                    SetToolbarButtonState(Me.DeleteMultipleRingsMenuItem, False, False)
+                    SetToolbarButtonState(Me.drillParameters2Button, False, False)
 
                 End If
             Else
                 ' Ringset has no rings.
 
-                ndy(Me.changeHoleDiametersMenuItem, False, False)
-                ndy(Me.moveRingsMenuItem, False, False)
-                ndy(Me.DeleteMultipleRingsMenuItem, False, False)
-                ndy(Me.drillParameters2Button, False, False)
+                SetToolbarButtonState(Me.changeHoleDiametersMenuItem, False, False)
+                SetToolbarButtonState(Me.moveRingsMenuItem, False, False)
+                SetToolbarButtonState(Me.DeleteMultipleRingsMenuItem, False, False)
+                SetToolbarButtonState(Me.drillParameters2Button, False, False)
 
             End If
 
@@ -190,7 +190,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub HandleMoveRingsClick(sender As Object, e As EventArgs)
+    Private Sub HandleMoveRingsClick(sender As Object, e As EventArgs) Handles moveRingsMenuItem.Click
 
         If myu.ActiveProject.ActiveScenario.ActiveRingSet IsNot Nothing Then
 
@@ -200,7 +200,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub HandleChangeHoleDiameterClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HandleChangeHoleDiameterClick(ByVal sender As Object, ByVal e As EventArgs) Handles changeHoleDiametersMenuItem.Click
 
         If myu.ActiveProject.ActiveScenario.ActiveRingSet IsNot Nothing Then
 
@@ -249,7 +249,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub btnAddDrill_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btnAddDrill_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_add_drill_to_database.Click
 
         If Me.myz IsNot Nothing Then
             DatabaseDialogHelpers(Of UUBase.Common.Core.DrillRig).AddItemToDatabase(myu.ActiveRepository.DrillRigs, myu, Me, myz.Drill)
@@ -269,7 +269,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub btn_dump_convention_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btn_dump_convention_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_dump_convention.Click
 
         If Me.myz IsNot Nothing Then
 
@@ -351,7 +351,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub CreateButtonClicked(sender As Object, e As EventArgs)
+    Private Sub CreateButtonClicked(sender As Object, e As EventArgs) Handles addScenarioButton.Click
 
         Me.CreateScenario()
 
@@ -447,7 +447,7 @@ Partial Public Class Main
     End Sub
 
 
-    Private Sub DeleteRing(sender As Object, e As EventArgs)
+    Private Sub DeleteRing(sender As Object, e As EventArgs) Handles deleteRingButton.Click
 
         ' Any missing link in this chain makes the click do nothing.
         If Me.myu IsNot Nothing AndAlso Me.myu.ActiveProject IsNot Nothing AndAlso Me.myu.ActiveProject.ActiveScenario IsNot Nothing AndAlso Me.myu.ActiveProject.ActiveScenario.ActiveRingSet IsNot Nothing AndAlso Me.myu.ActiveProject.ActiveScenario.ActiveRingSet.SelectedRing IsNot Nothing Then

@@ -37,7 +37,7 @@ Partial Public Class Main
     Private myy As RingEntity
     Private mza As SlotPattern
 
-    Private Sub DeleteSlotButtonClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub DeleteSlotButtonClick(ByVal sender As Object, ByVal e As EventArgs) Handles deleteSlotButton.Click
         Dim message As String
 
         ' Does nothing unless a scenario, ring set and selected ring all exist. A ring tied to
@@ -141,7 +141,7 @@ Partial Public Class Main
 
                         slotRemovalMenu = New ButtonItem(String.Empty, My.Resources.UI_Strings.str_Remove_Slot)
                         slotRemovalMenu.Image = My.Resources.slot_pattern_remove_16x16.GetMenuImage(isOnLockedLevel)
-                        AddHandler slotRemovalMenu.Click, AddressOf SlotRemovalMenu_Click
+                        AddHandler slotRemovalMenu.Click, AddressOf DeleteSlotButtonClick
 
                         slotRemovalMenu.Enabled = Not (ring.ContainsLockedHoles Or RingEntityAccessors.RingAssociatedWithBlast(ring)) AndAlso isOnLockedLevel
 
@@ -369,7 +369,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub buttonItemHostRock_Click(sender As Object, e As EventArgs) Handles btn_host_database.Click
+    Private Sub buttonItemHostRock_Click(sender As Object, e As EventArgs) Handles btn_host_database.Click, ActiveHostRockButton.Click
         Dim rock As Rock
         Dim readOnlyView As OreReadonlyView = Nothing
 
@@ -455,24 +455,24 @@ Partial Public Class Main
     Private Sub _UpdateSlotPatternActivation()
         If mza IsNot Nothing Then
             If myy IsNot Nothing AndAlso myy.ContainsLockedHoles Then
-                ActivateItemAndRibbonBarAncestors(deleteSlotButton, False, False)
-                ActivateItemAndRibbonBarAncestors(slotParameters2Button, False, False)
-                ActivateItemAndRibbonBarAncestors(slotPatternButton, False, False)
+                SetToolbarButtonState(deleteSlotButton, False, False)
+                SetToolbarButtonState(slotParameters2Button, False, False)
+                SetToolbarButtonState(slotPatternButton, False, False)
 
             Else
-                ActivateItemAndRibbonBarAncestors(deleteSlotButton, True, False)
-                ActivateItemAndRibbonBarAncestors(slotParameters2Button, True, False)
-                ActivateItemAndRibbonBarAncestors(slotPatternButton, True, False)
+                SetToolbarButtonState(deleteSlotButton, True, False)
+                SetToolbarButtonState(slotParameters2Button, True, False)
+                SetToolbarButtonState(slotPatternButton, True, False)
             End If
         Else ' No type selected
             If myy IsNot Nothing AndAlso myy.ContainsLockedHoles Then
-                ActivateItemAndRibbonBarAncestors(deleteSlotButton, False, False)
-                ActivateItemAndRibbonBarAncestors(slotParameters2Button, False, False)
-                ActivateItemAndRibbonBarAncestors(slotPatternButton, False, False)
+                SetToolbarButtonState(deleteSlotButton, False, False)
+                SetToolbarButtonState(slotParameters2Button, False, False)
+                SetToolbarButtonState(slotPatternButton, False, False)
             Else
-                ActivateItemAndRibbonBarAncestors(deleteSlotButton, False, False)
-                ActivateItemAndRibbonBarAncestors(slotParameters2Button, False, False)
-                ActivateItemAndRibbonBarAncestors(slotPatternButton, True, False)
+                SetToolbarButtonState(deleteSlotButton, False, False)
+                SetToolbarButtonState(slotParameters2Button, False, False)
+                SetToolbarButtonState(slotPatternButton, True, False)
             End If
         End If
     End Sub
@@ -488,7 +488,7 @@ Partial Public Class Main
                                                 chargeParameters2Button, primerParameters2Button, ImportSurveyedHolesButton}
 
         For Each ringCreationButton As ButtonItem In ringCreationButtons
-            ActivateItemAndRibbonBarAncestors(ringCreationButton, projectAvailable, False)
+            SetToolbarButtonState(ringCreationButton, projectAvailable, False)
         Next
 
     End Sub

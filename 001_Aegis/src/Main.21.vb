@@ -54,10 +54,10 @@ Partial Public Class Main
         If Not ringEntity Is Nothing Then
             UpdateEnabledStatesRingButtons(True)
             If ringEntity.ContainsLockedHoles Then
-                EnableDisableButtonMain(Me.slotParameters2Button, False, False)
-                EnableDisableButtonMain(Me.deleteSlotButton, False, False)
-                EnableDisableButtonMain(Me.slotPatternButton, False, False)
-                EnableDisableButtonMain(Me.deleteRingButton, False, False)
+                SetToolbarButtonState(Me.slotParameters2Button, False, False)
+                SetToolbarButtonState(Me.deleteSlotButton, False, False)
+                SetToolbarButtonState(Me.slotPatternButton, False, False)
+                SetToolbarButtonState(Me.deleteRingButton, False, False)
             End If
         Else
             UpdateEnabledStatesRingButtons(False)
@@ -70,7 +70,7 @@ Partial Public Class Main
         Me.ShowChildForm(New LightTableOptions2(myu))
     End Sub
 
-    Private Sub lightTableButton_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub lightTableButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles LightTableButton.Click
         ' Copies the button's current Checked state into the theme; nothing here toggles it.
         myu.Theme.LightTableProperties.ShowLightTableHoles = Me.LightTableButton.Checked
     End Sub
@@ -283,7 +283,7 @@ Partial Public Class Main
     End Sub
 
     Private Sub RestoreDefaultSettingsMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles DeleteUserSettingsButton.Click
-        PromptRestoreDefaults()
+        ResetApplicationSettings()
     End Sub
 
     Private Sub BackupSettingsButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BackupSettingsButton.Click
@@ -298,7 +298,7 @@ Partial Public Class Main
         RestoreSettingsToBackupArchive(backupArchiveFilePath, True)
     End Sub
 
-    Private Sub SaveSettingsAsMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SaveSettingsAsMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SaveToMenuItem.Click
         Dim backupArchiveFilePath As String
         Dim savedArchiveFilePath As String
         backupArchiveFilePath = BackupSettings()
@@ -351,7 +351,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub RestoreSettingsMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RestoreSettingsMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles RestoreSettingsButton.Click
         ' Open archive and import Aegis settings file.
         Dim restoreSettingsInstance As RestoreSettings
         Dim settingsBackupFolder As String
@@ -399,18 +399,16 @@ Partial Public Class Main
     End Sub
 
     Private Sub EmailLogsMostRecentMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles EmailLogsMostRecentButton.Click
-        EmailLogFiles(True)
+        EmailLogs(False)
     End Sub
 
     Private Sub EmailLogsAllMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles EmailLogsAllButton.Click
-        EmailLogFiles(False)
+        EmailLogs(True)
     End Sub
 
 #End Region 'Moved Friend Methods from Main file
 
 #Region "Moved Friend Properties from Main file"
-
-    Public Property SlotPattern() As SlotPattern
 
 #End Region 'Moved Friend Properties from Main file
 

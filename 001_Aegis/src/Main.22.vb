@@ -96,7 +96,7 @@ Partial Public Class Main
     ''' <summary>
     ''' Opens the release-notes help topic by its ID.
     ''' </summary>
-    Private Sub ReleaseNotes_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ReleaseNotes_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ReleaseNotesButton.Click
         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_RELEASE_NOTES)
     End Sub
 #End Region
@@ -114,7 +114,7 @@ Partial Public Class Main
             End If
             Return
         End If
-        ndy(slotParameters2Button, False, False)
+        SetToolbarButtonState(slotParameters2Button, False, False)
     End Sub
 
     Private Sub drillParameters2Button_Click(ByVal sender As Object, ByVal e As EventArgs) Handles drillParameters2Button.Click
@@ -245,7 +245,7 @@ Partial Public Class Main
         Return files.Paths.MakeSafeFilename(String.Format("{0}_{1}", name, If(metric, My.Resources.UI_Strings.str_metric1, My.Resources.UI_Strings.str_imperial1)), "_"c)
     End Function
 
-    Private Sub ExportHolePivots(ByVal exportable As IExportable)
+    Private Sub ExportPivotMarkers(ByVal exportable As IExportable)
         Dim fileName As String = Nothing
         If exportable Is Nothing Then Return
         Dim filter As String = "csv - *.csv|"

@@ -176,7 +176,7 @@ Partial Public Class Main
         If (Me.ActiveScenario.ActiveBlast Is Nothing) Then Exit Sub
 
         ' The blast is made active before the isosurface form opens for it.
-        Me.SetActiveBlast(Me.ActiveScenario.ActiveBlast)
+        Me.ActiveBlast = Me.ActiveScenario.ActiveBlast
 
         Dim form As New IsosurfaceForm(_settings, Me.ActiveScenario.ActiveBlast, CadViewport)
         Me.ShowChildForm(form)
@@ -197,7 +197,7 @@ Partial Public Class Main
             Me.ActiveScenario.ActiveBlast = cItem.Tag
         End If
     End Sub
-    Private Sub AnalyzerActiveBlast_Combobox_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub AnalyzerActiveBlast_Combobox_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbo_analyzer_active_blast.SelectedIndexChanged
         If TypeOf (Me.cbo_analyzer_active_blast.SelectedItem) Is DevComponents.Editors.ComboItem Then
             Dim cItem As DevComponents.Editors.ComboItem = Me.cbo_analyzer_active_blast.SelectedItem
             Me.ActiveScenario.ActiveBlast = cItem.Tag
@@ -240,12 +240,12 @@ Partial Public Class Main
     Private Sub DisplayActiveBlastOptions(ByVal cond As Boolean)
         ' Adding a blast depends on a ring set being loaded, not on an active blast, unlike the
         ' other buttons.
-        Me.EnableButton(Me.Blast_AddNewBlastButton, _currentRingSet IsNot Nothing, False)
-        Me.EnableButton(Me.Blast_EditActiveButton, cond, False)
-        Me.EnableButton(Me.Blast_DeleteActiveButton, cond, False)
-        Me.EnableButton(Me.Blast_IsosurfaceActiveButton, cond, False)
-        Me.EnableButton(Me.Blast_ChangeColorActiveButton, cond, False)
-        Me.EnableButton(Me.Blast_AddReportActiveButton, cond, False)
+        Me.SetToolbarButtonState(Me.Blast_AddNewBlastButton, _currentRingSet IsNot Nothing, False)
+        Me.SetToolbarButtonState(Me.Blast_EditActiveButton, cond, False)
+        Me.SetToolbarButtonState(Me.Blast_DeleteActiveButton, cond, False)
+        Me.SetToolbarButtonState(Me.Blast_IsosurfaceActiveButton, cond, False)
+        Me.SetToolbarButtonState(Me.Blast_ChangeColorActiveButton, cond, False)
+        Me.SetToolbarButtonState(Me.Blast_AddReportActiveButton, cond, False)
 
     End Sub
     Public Property BlastScalarField As ScalarFieldEntity

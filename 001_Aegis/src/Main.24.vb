@@ -51,7 +51,7 @@ Partial Public Class Main
         ShowChildForm(BMEWorkflowForm.CreateConnectRingOutlinesWorkflow(myGlobalSettings, myGlobalSettings.ActiveProject.ActiveScenario))
     End Sub
 
-    Private Sub ClearLegend_Click(sender As Object, e As EventArgs)
+    Private Sub ClearLegend_Click(sender As Object, e As EventArgs) Handles ClearSelectedLegendButton.Click
         ActiveLegend = Nothing
     End Sub
 
@@ -61,7 +61,7 @@ Partial Public Class Main
 
     Private blastMesh_importedExtensions As List(Of String)
 
-    Private Sub Main_DragEnter(sender As Object, e As DragEventArgs)
+    Private Sub CheckforCivilProject(sender As Object, e As DragEventArgs) Handles MyBase.DragEnter
         Dim files As String() = Nothing
         Dim allowed As Boolean = False
 
@@ -84,7 +84,7 @@ Partial Public Class Main
         e.Effect = If(allowed, DragDropEffects.Link, DragDropEffects.None)
     End Sub
 
-    Private Sub Main_DragDrop(sender As Object, e As DragEventArgs)
+    Private Sub ProcessCivilProjectData(sender As Object, e As DragEventArgs) Handles MyBase.DragDrop
         If Not e.Data.GetDataPresent(DataFormats.FileDrop) Then Return
 
         Dim files = CType(e.Data.GetData(DataFormats.FileDrop), String())
@@ -267,11 +267,11 @@ Partial Public Class Main
 #Region "Break Cavity"
 
     Private Sub isoValueMenuItem_Click(sender As Object, e As EventArgs) Handles isoValueMenuItem.Click
-        ShowChildForm(New MeshFieldForm2(myGlobalSettings, myGlobalSettings.ActiveProject.ActiveScenario.ActiveBlast, CadViewport, _StateManager))
+        ShowChildForm(New MeshFieldForm2(myGlobalSettings, myGlobalSettings.ActiveProject.ActiveScenario.ActiveBlast, CadViewport, StateManager))
     End Sub
 
     Private Sub bestFitMenuItem_Click(sender As Object, e As EventArgs) Handles bestFitMenuItem.Click
-        ShowChildForm(New BestFitForm2(myGlobalSettings, myGlobalSettings.ActiveProject.ActiveScenario.ActiveBlast, CadViewport, _StateManager))
+        ShowChildForm(New BestFitForm2(myGlobalSettings, myGlobalSettings.ActiveProject.ActiveScenario.ActiveBlast, CadViewport, StateManager))
     End Sub
 
     Private Sub dilutionButton_Click(sender As Object, e As EventArgs) Handles dilutionButton.Click
@@ -283,7 +283,7 @@ Partial Public Class Main
         ShowChildForm(New BlastDilutionForm(myGlobalSettings, myGlobalSettings.ActiveProject.ActiveScenario.ActiveBlast))
     End Sub
 
-    Private Sub deleteBreakCavityButton_Click(sender As Object, e As EventArgs)
+    Private Sub deleteBreakCavityButton_Click(sender As Object, e As EventArgs) Handles deleteBreakCavityButton.Click
         If myGlobalSettings.ActiveProject.ActiveScenario Is Nothing Then Return
         If myGlobalSettings.ActiveProject.ActiveScenario.ActiveBlast Is Nothing Then Return
 
@@ -316,9 +316,9 @@ Partial Public Class Main
 
             _breakCavityMesh = value
 
-            SetVisibleMenuItem(deleteBreakCavityButton, _breakCavityMesh IsNot Nothing, False)
-            SetVisibleMenuItem(transparentBreakCavityButton, _breakCavityMesh IsNot Nothing, True)
-            SetVisibleMenuItem(dilutionButton, _breakCavityMesh IsNot Nothing, True)
+            SetToolbarButtonState(deleteBreakCavityButton, _breakCavityMesh IsNot Nothing, False)
+            SetToolbarButtonState(transparentBreakCavityButton, _breakCavityMesh IsNot Nothing, True)
+            SetToolbarButtonState(dilutionButton, _breakCavityMesh IsNot Nothing, True)
             If _breakCavityMesh IsNot Nothing Then
 
                 ' Any alpha below 255 counts as transparent, so a mesh loaded with partial alpha
@@ -371,14 +371,14 @@ Partial Public Class Main
             _showBlockModelAsGradeField = value
 
             showGradeFieldButton.Checked = _showBlockModelAsGradeField
-            SetVisibleMenuItem(showGradeFieldButton, _showBlockModelAsGradeField, False)
+            SetToolbarButtonState(showGradeFieldButton, _showBlockModelAsGradeField, False)
 
-            SetVisibleMenuItem(projectFieldWhiteSlider, _showBlockModelAsGradeField, False)
-            SetVisibleMenuItem(meshGradeFieldButton, _showBlockModelAsGradeField, False)
+            SetToolbarButtonState(projectFieldWhiteSlider, _showBlockModelAsGradeField, False)
+            SetToolbarButtonState(meshGradeFieldButton, _showBlockModelAsGradeField, False)
             ' The opacity slider is shown only when the grade field is off, the reverse of the
             ' other controls.
-            SetVisibleMenuItem(blockModelOpacitySlider, Not _showBlockModelAsGradeField, False)
-            SetVisibleMenuItem(showProjectFieldButton, _showBlockModelAsGradeField, False)
+            SetToolbarButtonState(blockModelOpacitySlider, Not _showBlockModelAsGradeField, False)
+            SetToolbarButtonState(showProjectFieldButton, _showBlockModelAsGradeField, False)
 
             'Allows others to be notified of property changes in this control
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("ShowGradeModel"))

@@ -251,9 +251,9 @@ Partial Public Class Main
 
         ' The views are refreshed even when there is no active ring set. Each viewport may be
         ' Nothing.
-        If Not CadTabbedViewport Is Nothing Then CadTabbedViewport.UpdateView()
-        If Not PlanOrElevationTabbedViewport Is Nothing Then PlanOrElevationTabbedViewport.UpdateView()
-        If Not SliceViewportChildForm Is Nothing Then SliceViewportChildForm.UpdateView()
+        If Not CadViewport Is Nothing Then CadViewport.UpdateView()
+        If Not StopeLayoutControl_other Is Nothing Then StopeLayoutControl_other.UpdateView()
+        If Not HoleLayoutControl Is Nothing Then HoleLayoutControl.UpdateView()
     End Sub
 
     Sub UpdateLockRibbonButton(ringSet As RingSet)
@@ -343,7 +343,7 @@ Partial Public Class Main
 
 #End Region
 
-    Private Sub Main_FormClosing(sender As Object, e As EventArgs)
+    Private Sub Main_FormClosing(sender As Object, e As EventArgs) Handles MyBase.FormClosing
         RemoveEventHandlers()
     End Sub
 
@@ -356,81 +356,81 @@ Partial Public Class Main
     Sub RemoveEventHandlers()
         ' The same method is attached to both the changing and the changed event, so both must be
         ' removed.
-        RemoveHandler myu.InteractionObject.ActiveRingChanging, AddressOf RaiseActiveRingChangedRequestForProjectObject
-        RemoveHandler myu.InteractionObject.ActiveRingChanged, AddressOf RaiseActiveRingChangedRequestForProjectObject
+        RemoveHandler myu.InteractionObject.ActiveRingChanging, AddressOf On_ActiveRingChanging_OrEdit
+        RemoveHandler myu.InteractionObject.ActiveRingChanged, AddressOf On_ActiveRingChanging_OrEdit
 
         If CadViewport IsNot Nothing Then
-            RemoveHandler CadViewport.DragEnter, AddressOf Aegis_DragEnter
-            RemoveHandler CadViewport.DragDrop, AddressOf Aegis_DragDrop
+            RemoveHandler CadViewport.DragEnter, AddressOf CheckforCivilProject
+            RemoveHandler CadViewport.DragDrop, AddressOf ProcessCivilProjectData
         End If
-        If CadTabbedViewport IsNot Nothing Then
-            RemoveHandler CadTabbedViewport.DragEnter, AddressOf Aegis_DragEnter
-            RemoveHandler CadTabbedViewport.DragDrop, AddressOf Aegis_DragDrop
+        If CadViewport IsNot Nothing Then
+            RemoveHandler CadViewport.DragEnter, AddressOf CheckforCivilProject
+            RemoveHandler CadViewport.DragDrop, AddressOf ProcessCivilProjectData
         End If
-        If SliceViewportChildForm IsNot Nothing Then
-            RemoveHandler SliceViewportChildForm.DragEnter, AddressOf Aegis_DragEnter
-            RemoveHandler SliceViewportChildForm.DragDrop, AddressOf Aegis_DragDrop
+        If HoleLayoutControl IsNot Nothing Then
+            RemoveHandler HoleLayoutControl.DragEnter, AddressOf CheckforCivilProject
+            RemoveHandler HoleLayoutControl.DragDrop, AddressOf ProcessCivilProjectData
         End If
-        If PlanOrElevationTabbedViewport IsNot Nothing Then
-            RemoveHandler PlanOrElevationTabbedViewport.DragEnter, AddressOf Aegis_DragEnter
-            RemoveHandler PlanOrElevationTabbedViewport.DragDrop, AddressOf Aegis_DragDrop
-        End If
-
-        If ReportGallery IsNot Nothing Then
-            RemoveHandler ReportGallery.ItemSelected, AddressOf ReportGallery_ItemSelected
-            RemoveHandler ReportGallery.ReportNewOrEditInvoked, AddressOf ReportGallery_ReportNewOrEditInvoked
+        If StopeLayoutControl_other IsNot Nothing Then
+            RemoveHandler StopeLayoutControl_other.DragEnter, AddressOf CheckforCivilProject
+            RemoveHandler StopeLayoutControl_other.DragDrop, AddressOf ProcessCivilProjectData
         End If
 
-        If tddReportGallery IsNot Nothing Then
-            RemoveHandler tddReportGallery.ItemSelected, AddressOf ReportGallery_ItemSelected
-            RemoveHandler tddReportGallery.ReportNewOrEditInvoked, AddressOf ReportGallery_ReportNewOrEditInvoked
+        If mxv IsNot Nothing Then
+            RemoveHandler mxv.ItemSelected, AddressOf On_ReportGallery_ItemSelected
+            RemoveHandler mxv.ReportNewOrEditInvoked, AddressOf On_ReportNewOrEditInvoked
         End If
 
-        If CadBlastReportGallery IsNot Nothing Then
-            RemoveHandler CadBlastReportGallery.ItemSelected, AddressOf ReportGallery_ItemSelected
-            RemoveHandler CadBlastReportGallery.ReportNewOrEditInvoked, AddressOf ReportGallery_ReportNewOrEditInvoked
+        If scenarioReportGallery IsNot Nothing Then
+            RemoveHandler scenarioReportGallery.ItemSelected, AddressOf On_ReportGallery_ItemSelected
+            RemoveHandler scenarioReportGallery.ReportNewOrEditInvoked, AddressOf On_ReportNewOrEditInvoked
         End If
 
-        If RingReportGallery IsNot Nothing Then
-            RemoveHandler RingReportGallery.ItemSelected, AddressOf ReportGallery_ItemSelected
-            RemoveHandler RingReportGallery.ReportNewOrEditInvoked, AddressOf ReportGallery_ReportNewOrEditInvoked
+        If blastReportGallery IsNot Nothing Then
+            RemoveHandler blastReportGallery.ItemSelected, AddressOf On_ReportGallery_ItemSelected
+            RemoveHandler blastReportGallery.ReportNewOrEditInvoked, AddressOf On_ReportNewOrEditInvoked
         End If
 
-        If CoreSample_SlotPattern_List IsNot Nothing Then
-            RemoveHandler CoreSample_SlotPattern_List.ItemSelected, AddressOf coreSamplePatternItemSelected
-            RemoveHandler CoreSample_SlotPattern_List.ItemNewOrEditInvoked, AddressOf coreSamplePatternItemNewOrEditInvoked
+        If ringSetReportGallery IsNot Nothing Then
+            RemoveHandler ringSetReportGallery.ItemSelected, AddressOf On_ReportGallery_ItemSelected
+            RemoveHandler ringSetReportGallery.ReportNewOrEditInvoked, AddressOf On_ReportNewOrEditInvoked
         End If
 
-        If CoreSample_Legend_List IsNot Nothing Then
-            RemoveHandler CoreSample_Legend_List.ItemNewOrEditInvoked, AddressOf coreSampleLegendItemNewOrEditInvoked
-            RemoveHandler CoreSample_Legend_List.ItemSelected, AddressOf coreSampleLegendItemSelected
+        If mxz IsNot Nothing Then
+            RemoveHandler mxz.ItemSelected, AddressOf OnSetActiveSlotPattern
+            RemoveHandler mxz.ItemNewOrEditInvoked, AddressOf OnItemNewOrEditInvoked
         End If
 
-        If PromptMaterialComboManager IsNot Nothing Then
-            RemoveHandler PromptMaterialComboManager.ItemSelected, AddressOf PromptMaterialItemSelected
+        If mya IsNot Nothing Then
+            RemoveHandler mya.ItemNewOrEditInvoked, AddressOf LegendGallery_PropertiesClicked
+            RemoveHandler mya.ItemSelected, AddressOf LegendGallery_ItemClicked
         End If
 
-        If FaceMaterialComboManager IsNot Nothing Then
-            RemoveHandler FaceMaterialComboManager.ItemSelected, AddressOf FaceMaterialItemSelected
+        If myb IsNot Nothing Then
+            RemoveHandler myb.ItemSelected, AddressOf _AegisProjectTreeControl_OreChanged
         End If
 
-        If currentRingSet IsNot Nothing Then
-            RemoveHandler currentRingSet.RingEntities.CollectionChanged, AddressOf RingEntities_VoidShots_CollectionChanged
-            RemoveHandler currentRingSet.RingEntities.ElementPropertyChanged, AddressOf RingEntities_VoidShots_CollectionElementChanged
+        If myc IsNot Nothing Then
+            RemoveHandler myc.ItemSelected, AddressOf _AegisProjectTreeControl_HostRockChanged
+        End If
+
+        If mySelectedRingSet IsNot Nothing Then
+            RemoveHandler mySelectedRingSet.RingEntities.CollectionChanged, AddressOf RingCollectionChanged
+            RemoveHandler mySelectedRingSet.RingEntities.ElementPropertyChanged, AddressOf RingEntitiesHandlePropertyChanged
         End If
 
         If ringsets IsNot Nothing Then
-            RemoveHandler ringsets.CollectionChanged, AddressOf Ringsets_CollectionChanged
-            RemoveHandler ringsets.ElementPropertyChanged, AddressOf Ringsets_CollectionChanged
+            RemoveHandler ringsets.CollectionChanged, AddressOf UpdateRingSetCombo
+            RemoveHandler ringsets.ElementPropertyChanged, AddressOf UpdateRingSetCombo
         End If
 
         If blasts IsNot Nothing Then
-            RemoveHandler blasts.CollectionChanged, AddressOf Blasts_CollectionChanged
+            RemoveHandler blasts.CollectionChanged, AddressOf OnBlastCollectionChanged
         End If
 
         If scenarios IsNot Nothing Then
-            RemoveHandler scenarios.CollectionChanged, AddressOf Scenarios_CollectionChanged
-            RemoveHandler scenarios.ElementPropertyChanged, AddressOf Scenarios_CollectionChanged
+            RemoveHandler scenarios.CollectionChanged, AddressOf ActiveProject_ActiveScenario_CollectionChanged
+            RemoveHandler scenarios.ElementPropertyChanged, AddressOf ActiveProject_ActiveScenario_CollectionChanged
         End If
 
         ' Removing a handler that was never added does nothing for ordinary events, so both mesh
@@ -441,6 +441,8 @@ Partial Public Class Main
         End If
     End Sub
 
+    Private m_tabbedDocumentEnabled As Boolean
+
     Public Property TabbedDocumentEnabled As Boolean
         Get
             Return m_tabbedDocumentEnabled
@@ -450,9 +452,9 @@ Partial Public Class Main
             ' together so they stay in step.
             If m_tabbedDocumentEnabled = value Then Return
             m_tabbedDocumentEnabled = value
-            TabbedMDI.Enabled = m_tabbedDocumentEnabled
-            _3DMDI.Enabled = m_tabbedDocumentEnabled
-            RibbonTabbedMDI_ToggleButton.Enabled = m_tabbedDocumentEnabled
+            DockSite9.Enabled = m_tabbedDocumentEnabled
+            CadViewport.Enabled = m_tabbedDocumentEnabled
+            ViewRibbonTabItem.Enabled = m_tabbedDocumentEnabled
         End Set
     End Property
 

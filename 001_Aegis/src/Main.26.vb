@@ -16,17 +16,9 @@ Partial Public Class Main
     Implements IParentForm
     Implements ComponentModel.INotifyPropertyChanged
 
-    Private _state_manager As StateManager
-    Private _stope_section_control_single As StopeLayoutControl
-    Private _stope_section_control_tree As StopeLayoutControl
-    Private _stope_layout_grid As StopeLayoutGrid
-    Private _hole_listing_section_control As HoleLayoutControl
-    Private _status_changed_list As HoleGridControl
-    Private _ring_listing_grid As ChargeGrid
-    Private _primer_listing_grid As PrimingPointGrid
     Private _local_settings As GlobalSettings
     Private _controls_enabled As Boolean
-    Private _disabled_bar_items As Dictionary(Of DevComponents.DotNetBar.BaseItem, Boolean)
+    Private _disabled_bar_items As New Dictionary(Of DevComponents.DotNetBar.BaseItem, Boolean)
     Private _child As ChildFormSuperClass
     Private _analyzer_options As AnalyzerOptionsManager
     Private _base_title As String
@@ -63,7 +55,7 @@ Partial Public Class Main
                 Dim allow_edit = _local_settings IsNot Nothing AndAlso Not _local_settings.ReadOnlyMode
                 Logger.Debug(MethodBase.GetCurrentMethod().Name, _controls_enabled AndAlso allow_edit)
 
-                Dim all_section_views As StopeSectionControl2() = {_stope_section_control_tree, _stope_section_control_single, _hole_listing_section_control}
+                Dim all_section_views As StopeSectionControl2() = {StopeLayoutControl, StopeLayoutControl_other, HoleLayoutControl}
                 For Each view In all_section_views
                     view.AllowEdit = _controls_enabled AndAlso allow_edit
                 Next
@@ -71,10 +63,10 @@ Partial Public Class Main
                 Logger.Debug(MethodBase.GetCurrentMethod().Name, _controls_enabled AndAlso _local_settings?.License?.CurrentDesignerLicense IsNot Nothing)
                 Logger.Debug(MethodBase.GetCurrentMethod().Name, _local_settings?.License?.CurrentDesignerLicense?.Basic)
 
-                _status_changed_list.AllowEdit = _controls_enabled AndAlso allow_edit
-                _ring_listing_grid.AllowEdit = _controls_enabled AndAlso allow_edit
-                _primer_listing_grid.AllowEdit = _controls_enabled AndAlso allow_edit
-                _stope_layout_grid.AllowEdit = _controls_enabled AndAlso allow_edit
+                HoleGridControl.AllowEdit = _controls_enabled AndAlso allow_edit
+                ChargeGrid.AllowEdit = _controls_enabled AndAlso allow_edit
+                PrimingPointGrid.AllowEdit = _controls_enabled AndAlso allow_edit
+                StopeLayoutGridControl.AllowEdit = _controls_enabled AndAlso allow_edit
 
                 CadViewport.Enabled = _controls_enabled
                 ProjectTreeControl.Enabled = _controls_enabled
@@ -129,13 +121,13 @@ Partial Public Class Main
     ''' <summary>
     ''' The two sort items always end up with opposite checked states.
     ''' </summary>
-    Private Sub mi_sort_hole_list_ccw_Click(sender As Object, e As EventArgs)
+    Private Sub mi_sort_hole_list_ccw_Click(sender As Object, e As EventArgs) Handles mi_sort_hole_list_ccw.Click
         _local_settings.Theme.SortHoleListingsTableCW = False
         mi_sort_hole_list_ccw.Checked = Not _local_settings.Theme.SortHoleListingsTableCW
         mi_sort_hole_list_cw.Checked = _local_settings.Theme.SortHoleListingsTableCW
     End Sub
 
-    Private Sub mi_sort_hole_list_cw_Click(sender As Object, e As EventArgs)
+    Private Sub mi_sort_hole_list_cw_Click(sender As Object, e As EventArgs) Handles mi_sort_hole_list_cw.Click
         _local_settings.Theme.SortHoleListingsTableCW = True
         mi_sort_hole_list_ccw.Checked = Not _local_settings.Theme.SortHoleListingsTableCW
         mi_sort_hole_list_cw.Checked = _local_settings.Theme.SortHoleListingsTableCW
@@ -194,10 +186,10 @@ Partial Public Class Main
 
             If package_loaded Then
                 Logger.Debug("unlocking analyze advanced license")
-                AegisLicenseManager.SynelinLicenseManager.UnlockSynelinAnalyzerLicense()
+                AegisLicenseManager.DatamineLicenseManager.UnlockDatamineAnalyzerLicense()
             Else
                 Logger.Debug("locking analyze advanced license")
-                AegisLicenseManager.SynelinLicenseManager.LockSynelinAnalyzerLicense(Nothing)
+                AegisLicenseManager.DatamineLicenseManager.LockDatamineAnalyzerLicense(Nothing)
             End If
 
             updateJustAnalyzeLicenseRibbon()
@@ -248,7 +240,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub btn_apply_cost_Click(sender As Object, e As EventArgs)
+    Private Sub btn_apply_cost_Click(sender As Object, e As EventArgs) Handles btn_apply_cost_model.Click
         _apply_cost_dialog()
     End Sub
 
@@ -271,7 +263,7 @@ Partial Public Class Main
     End Sub
 
     Private Sub btn_mesh_field_Click(sender As Object, e As EventArgs) Handles btn_mesh_field.Click
-        Me.ShowChildForm(New MeshFieldForm2(Me._local_settings, Me._local_settings.ActiveProject.ActiveScenario.ActiveBlast, Me.CadViewport, Me._state_manager))
+        Me.ShowChildForm(New MeshFieldForm2(Me._local_settings, Me._local_settings.ActiveProject.ActiveScenario.ActiveBlast, Me.CadViewport, Me.StateManager))
     End Sub
 
     Private Sub btn_delete_field_Click(sender As Object, e As EventArgs) Handles btn_delete_field.Click
@@ -293,13 +285,13 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub btn_show_fields_Click(sender As Object, e As EventArgs)
+    Private Sub btn_show_fields_Click(sender As Object, e As EventArgs) Handles btn_view_field.Click
         If Me.GlobalSettings IsNot Nothing Then
             Me.GlobalSettings.ShowFields = Not Me.GlobalSettings.ShowFields
         End If
     End Sub
 
-    Private Sub btn_manage_wireframes_Click(sender As Object, e As EventArgs)
+    Private Sub btn_manage_wireframes_Click(sender As Object, e As EventArgs) Handles mi_all_mesh_properties.Click
         Dim form = New MeshPropertiesForm(_local_settings, _local_settings.ActiveProject.GetAllMeshes(), UI_Strings.str_Project_Wireframes_Properties)
         form.ShowDialog(Me)
     End Sub
@@ -371,14 +363,39 @@ Partial Public Class Main
 
     End Sub
 
-    Private Function CreateTooltipInfo(ByVal header As String, ByVal body As String, Optional tips As Boolean = False, Optional ByVal button As DevComponents.DotNetBar.ButtonItem = Nothing) As DevComponents.DotNetBar.SuperTooltipInfo
+    Private Shared Function NotesToolTipCreator(ByVal header As String, ByVal body As String, Optional tips As Boolean = False, Optional ByVal button As DevComponents.DotNetBar.BaseItem = Nothing) As DevComponents.DotNetBar.SuperTooltipInfo
         ' The transformed header is used both as the tooltip header and as the input to prcolor.
         header = setuptypestr(header, tips, button)
         Return New DevComponents.DotNetBar.SuperTooltipInfo(header, String.Empty, prcolor(header, body, tips, button), Nothing, Nothing, CType(17, DevComponents.DotNetBar.eTooltipColor))
     End Function
 
-    Private Function CreateTooltipInfo(ByVal header As String, ByVal body As String, ByVal image As System.Drawing.Image, Optional tips As Boolean = False, Optional ByVal button As DevComponents.DotNetBar.ButtonItem = Nothing) As DevComponents.DotNetBar.SuperTooltipInfo
+    Private Shared Function NotesToolTipCreator(ByVal header As String, ByVal body As String, ByVal image As System.Drawing.Image, Optional tips As Boolean = False, Optional ByVal button As DevComponents.DotNetBar.BaseItem = Nothing) As DevComponents.DotNetBar.SuperTooltipInfo
         header = setuptypestr(header, tips, button)
         Return New DevComponents.DotNetBar.SuperTooltipInfo(header, String.Empty, prcolor(header, body, tips, button), image, Nothing, CType(17, DevComponents.DotNetBar.eTooltipColor))
+    End Function
+
+    ''' <summary>
+    ''' Title of a command's hover help: in read-only mode a command that edits the project (one
+    ''' that passes its item) says so after its title.
+    ''' </summary>
+    Private Shared Function setuptypestr(ByVal header As String, ByVal tips As Boolean, ByVal button As DevComponents.DotNetBar.BaseItem) As String
+        If tips AndAlso button IsNot Nothing Then Return String.Format("{0} ({1})", header, UI_Strings.str_ReadOnly)
+        Return header
+    End Function
+
+    ''' <summary>
+    ''' Body of a command's hover help: in read-only mode the body of a command that edits the
+    ''' project ends with the read-only notice in red.
+    ''' </summary>
+    Private Shared Function prcolor(ByVal header As String, ByVal body As String, ByVal tips As Boolean, ByVal button As DevComponents.DotNetBar.BaseItem) As String
+        If tips AndAlso button IsNot Nothing Then Return String.Format("{0}<br/><font color=""red"">{1}</font>", body, UI_Strings.str_ReadOnly)
+        Return body
+    End Function
+
+    ''' <summary>
+    ''' Plain-text hover help of a menu item, marked in read-only mode like the titles above.
+    ''' </summary>
+    Private Shared Function NotesToolTipTextCreator(ByVal text As String, ByVal tips As Boolean, ByVal button As DevComponents.DotNetBar.BaseItem) As String
+        Return setuptypestr(text, tips, button)
     End Function
 End Class

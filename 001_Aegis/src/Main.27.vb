@@ -25,7 +25,6 @@ Partial Public Class Main
     Implements INotifyPropertyChanged
 
 #Region "Private Fields"
-    Dim _projectList As BindingList(Of ProjectHeader)
 #End Region
 
 #Region "Private Methods"
@@ -86,7 +85,7 @@ Partial Public Class Main
 
             Dim f As Font = Ribbon1.Font
 
-            For Each d As ProjectHeader In _projectList
+            For Each d As ProjectHeader In ProjectHeaders
 
                 ' The full project file path is the folder plus Id and the project extension, e.g.
                 ' folder "D:\Jobs" with Id "Pit2" gives "D:\Jobs\Pit2" followed by the extension.
@@ -280,17 +279,17 @@ Partial Public Class Main
     End Sub
 
     Private Sub FormShown()
-        Log.Debug("working on initialising licensing")
+        Logger.Debug("working on initialising licensing")
         InitialiseLicensing()
-        Log.Debug("checking in licensed features")
+        Logger.Debug("checking in licensed features")
         ' Licensing must be initialised before features are checked in; read-only mode is passed
         ' on to the check-in.
         CheckInHandler(_settings.ReadOnlyMode)
-        Log.Debug("started request monitoring thread")
+        Logger.Debug("started request monitoring thread")
     End Sub
 
     Private Sub MainFormLoad()
-        Log.Debug("subscribing to license event handlers")
+        Logger.Debug("subscribing to license event handlers")
         ' Handlers are attached before monitoring starts, so events raised by monitoring reach
         ' them.
         AddHandler AegisLicenseManager.ClientServerLicenseManager.LicenseRenewFailed, AddressOf LicenseRenewFailedHandler
@@ -298,18 +297,18 @@ Partial Public Class Main
         AddHandler AegisLicenseManager.ClientServerLicenseManager.AutomaticLicenseRenewFailed, AddressOf AutomaticLicenseRenewFailedHandler
         AddHandler AegisLicenseManager.ClientServerLicenseManager.LicenseExpiryWarningEvent, AddressOf LicenseExpiryWarningHandler
         AddHandler AegisLicenseManager.ClientServerLicenseManager.CheckInFailed, AddressOf CheckInFailedHandler
-        Log.Debug("completed subscribing to license event handlers")
+        Logger.Debug("completed subscribing to license event handlers")
         StartLicenseRequestMonitoring()
-        Log.Debug("")
+        Logger.Debug("")
     End Sub
     Private Sub MainFormClosing()
-        Log.Debug("checking out licensed features using cloud services")
+        Logger.Debug("checking out licensed features using cloud services")
         SolutionControlCheckOutHandler()
-        Log.Debug("unsubscribing license event handlers")
+        Logger.Debug("unsubscribing license event handlers")
     End Sub
     Private Sub MainFormLoad1()
 
-        Log.Debug("")
+        Logger.Debug("")
 
         Dim designerLicense As UUBase.Licensing.Entities.AegisLicense.DesignerOptions
 
@@ -321,21 +320,21 @@ Partial Public Class Main
             ApplyDesignerLicense()
         End If
 
-        Log.Debug("")
+        Logger.Debug("")
         InitialiseMainForm()
-        Log.Debug("")
+        Logger.Debug("")
         RegisterPluginPanels()
 
     End Sub
 
     Private Function CheckOutActionRequested() As CustomActionResult
-        Log.Debug("")
+        Logger.Debug("")
         CheckUserOut()
         Return New CustomActionResult(True)
     End Function
 
     Private Sub LicenseActionRequested()
-        Log.Debug("")
+        Logger.Debug("")
         ProcessLicenseAction()
     End Sub
 

@@ -1,5 +1,6 @@
 Imports Aegis.Licensing.Managers
 Imports UUBase.Common
+Imports Aegis.Licensing.EventArguments
 
 Partial Public Class Main
     Inherits DevComponents.DotNetBar.Office2007RibbonForm
@@ -40,35 +41,35 @@ Partial Public Class Main
             ' Only the license type current on the first call gets its handlers, because the flag
             ' stops any later run of this block.
             Select Case Licensing.Managers.AegisLicenseManager.LicenseType
-                Case files.LicenseFileType.LicenseType.ClientServer
-                    AddHandler Licensing.Managers.AegisLicenseManager.ClientServerLicenseManager.LicenseRenewFailed, AddressOf OnLicenseRenewFailed
+                Case files.LicenseFileType.LicenseType.Aegis
+                    AddHandler Licensing.Managers.AegisLicenseManager.ClientServerLicenseManager.LicenseRenewFailed, AddressOf AegisLicensingManager_LicenseRevoked
                     AddHandler Licensing.Managers.AegisLicenseManager.ClientServerLicenseManager.CheckInComplete, AddressOf OnCheckInComplete
-                    AddHandler Licensing.Managers.AegisLicenseManager.ClientServerLicenseManager.AutomaticLicenseRenewFailed, AddressOf OnAutomaticLicenseRenewFailed
+                    AddHandler Licensing.Managers.AegisLicenseManager.ClientServerLicenseManager.AutomaticLicenseRenewFailed, AddressOf AegisLicensingManager_LicenseRevoked
                     AddHandler Licensing.Managers.AegisLicenseManager.ClientServerLicenseManager.LicenseExpiryWarningEvent, AddressOf OnLicenseExpiryWarning
-                    AddHandler Licensing.Managers.AegisLicenseManager.ClientServerLicenseManager.CheckInFailed, AddressOf OnCheckInFailedEvent
-                Case files.LicenseFileType.LicenseType.Vulcan
-                    AddHandler AegisLicenseManager.MilarexVulcanLicenseManager.SetupVulcanLicenseRequested, AddressOf OpenVulcanWindow
-                    AddHandler AegisLicenseManager.MilarexVulcanLicenseManager.VulcanLicenseRetryRequested, AddressOf VulcanSaveProjectAndLockApplication
-                    AddHandler AegisLicenseManager.MilarexVulcanLicenseManager.VulcanLockApplicationRequested, AddressOf VulcanLockApplication
-                    AddHandler AegisLicenseManager.MilarexVulcanLicenseManager.ConfigureLicensedApplicationRequested, AddressOf ConfigAndUnlockVulcanLicensedApplication
+                    AddHandler Licensing.Managers.AegisLicenseManager.ClientServerLicenseManager.CheckInFailed, AddressOf AegisLicensingManager_StartReservationRenewalFailed
+                Case files.LicenseFileType.LicenseType.Milarex
+                    AddHandler AegisLicenseManager.MilarexVulcanLicenseManager.SetupVulcanLicenseRequested, AddressOf btn_browse_mining_API_path_Click
+                    AddHandler AegisLicenseManager.MilarexVulcanLicenseManager.VulcanLicenseRetryRequested, AddressOf Main_SaveProject
+                    AddHandler AegisLicenseManager.MilarexVulcanLicenseManager.VulcanLockApplicationRequested, AddressOf AegisLicensingDisabledEventHandler
+                    AddHandler AegisLicenseManager.MilarexVulcanLicenseManager.ConfigureLicensedApplicationRequested, AddressOf CheckLicense
                 Case files.LicenseFileType.LicenseType.Datamine
-                    AddHandler AegisLicenseManager.DatamineLicenseManager.LockDatamineDesignerLicenseRequested, AddressOf LockDatamineDesignerLicense
-                    AddHandler AegisLicenseManager.DatamineLicenseManager.LockDatamineAnalyzerLicenseRequested, AddressOf LockDatamineAnalyzerLicense
-                Case files.LicenseFileType.LicenseType.Dongle
-                    AddHandler AegisLicenseManager.DongleLicenseManager.ClientDongleKeyRequested, AddressOf GetClientProjectDetailsOnDongleCheck
-                    AddHandler AegisLicenseManager.DongleLicenseManager.DongleLicenseWarningDisplayRequest, AddressOf ShowDongleWarning
+                    AddHandler AegisLicenseManager.DatamineLicenseManager.LockDatamineDesignerLicenseRequested, AddressOf mym_SynelinLicenseLockRequiredHandler
+                    AddHandler AegisLicenseManager.DatamineLicenseManager.LockDatamineAnalyzerLicenseRequested, AddressOf mym_SynelinAnalyzerLicenseLockRequiredHandler
+                Case files.LicenseFileType.LicenseType.Pantherware
+                    AddHandler AegisLicenseManager.DongleLicenseManager.ClientDongleKeyRequested, AddressOf m_DongleMessageHandling
+                    AddHandler AegisLicenseManager.DongleLicenseManager.DongleLicenseWarningDisplayRequest, AddressOf mys_AegisKeyStateDetected
                     AddHandler AegisLicenseManager.DongleLicenseManager.ConfigureLicensedApplicationRequested, AddressOf ConfigAndUnlockDongleLicensedApplication
-                    AddHandler AegisLicenseManager.DongleLicenseManager.DisableAegisRequested, AddressOf UnlockApplicationOnDongleExpiry
-                Case files.LicenseFileType.LicenseType.Standalone
+                    AddHandler AegisLicenseManager.DongleLicenseManager.DisableAegisRequested, AddressOf m_DongleDisableAegis
+                Case files.LicenseFileType.LicenseType.SelneVia
 
-                ' Unrecognised license types get the same client-server handlers, while Standalone
+                ' Unrecognised license types get the same client-server handlers, while SelneVia
                 ' gets none.
                 Case Else
-                    AddHandler Licensing.Managers.AegisLicenseManager.ClientServerLicenseManager.LicenseRenewFailed, AddressOf OnLicenseRenewFailed
+                    AddHandler Licensing.Managers.AegisLicenseManager.ClientServerLicenseManager.LicenseRenewFailed, AddressOf AegisLicensingManager_LicenseRevoked
                     AddHandler Licensing.Managers.AegisLicenseManager.ClientServerLicenseManager.CheckInComplete, AddressOf OnCheckInComplete
-                    AddHandler Licensing.Managers.AegisLicenseManager.ClientServerLicenseManager.AutomaticLicenseRenewFailed, AddressOf OnAutomaticLicenseRenewFailed
+                    AddHandler Licensing.Managers.AegisLicenseManager.ClientServerLicenseManager.AutomaticLicenseRenewFailed, AddressOf AegisLicensingManager_LicenseRevoked
                     AddHandler Licensing.Managers.AegisLicenseManager.ClientServerLicenseManager.LicenseExpiryWarningEvent, AddressOf OnLicenseExpiryWarning
-                    AddHandler Licensing.Managers.AegisLicenseManager.ClientServerLicenseManager.CheckInFailed, AddressOf OnCheckInFailedEvent
+                    AddHandler Licensing.Managers.AegisLicenseManager.ClientServerLicenseManager.CheckInFailed, AddressOf AegisLicensingManager_StartReservationRenewalFailed
             End Select
 
 
@@ -79,6 +80,94 @@ Partial Public Class Main
 		End If
 
 	End Function
+
+    ''' <summary>Set once ApplicationIsReady has joined the licence managers' events.</summary>
+    Private LicenseEventsConnected As Boolean
+
+    ''' <summary>
+    ''' The window is locked while the licence state is validated. When client/server licensing
+    ''' grants no licence, and read-only mode was not chosen for the start, the licensing wizard is
+    ''' offered.
+    ''' </summary>
+    Private Async Function CheckCurrentLicense() As Task
+        Await ValidateLicenseAsync()
+        If AegisLicenseManager.GetUsingAegisLicense() AndAlso GlobalSettings?.License Is Nothing AndAlso
+           Not (GlobalSettings?.LicenseSettings?.ReadOnlyModeOnStartup).GetValueOrDefault() Then
+            CompleteLicenseManagerSetup(True, True)
+        End If
+    End Function
+
+    Private Async Sub ConfigAndUnlockLicensedApplication(sender As Object, e As EventArgs)
+        Await Me.ConfigAndUnlockLicensedApplicationAsync()
+    End Sub
+
+    ''' <summary>
+    ''' The features follow the licence now held, and the window unlocks when there is one.
+    ''' </summary>
+    Private Function ConfigAndUnlockLicensedApplicationAsync() As Task
+        If Me.InvokeRequired Then
+            Me.Invoke(Sub() ConfigAndUnlockLicensedApplicationAsync())
+            Return Task.CompletedTask
+        End If
+        mys_HandleLicenseRetrieved()
+        AegisLicense_BlockPrivileges(GlobalSettings?.License Is Nothing)
+        Return Task.CompletedTask
+    End Function
+
+    ''' <summary>The dongle or Vulcan manager found its licence valid: the window unlocks.</summary>
+    Private Sub OnLicensedAppUnlocked(sender As Object, e As EventArgs)
+        If Me.InvokeRequired Then
+            Me.Invoke(Sub() OnLicensedAppUnlocked(sender, e))
+            Return
+        End If
+        AegisLicense_BlockPrivileges(False)
+    End Sub
+
+    Private Sub DisplayLicenseErrorMessage(sender As Object, e As SimpleMessageEventArgs)
+        If Me.InvokeRequired Then
+            Me.Invoke(Sub() DisplayLicenseErrorMessage(sender, e))
+            Return
+        End If
+        MessageBox.Show(Me, e.Message, My.Resources.UI_Strings.str_Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
+    End Sub
+
+    ''' <summary>
+    ''' Another licence type fell back to client/server licensing: its manager is new, so its
+    ''' events are joined here.
+    ''' </summary>
+    Private Sub ApplicationUsingHasp(sender As Object, e As EventArgs)
+        With AegisLicenseManager.ClientServerLicenseManager
+            AddHandler .LicenseRenewFailed, AddressOf AegisLicensingManager_LicenseRevoked
+            AddHandler .CheckInComplete, AddressOf OnCheckInComplete
+            AddHandler .AutomaticLicenseRenewFailed, AddressOf AegisLicensingManager_LicenseRevoked
+            AddHandler .LicenseExpiryWarningEvent, AddressOf OnLicenseExpiryWarning
+            AddHandler .CheckInFailed, AddressOf AegisLicensingManager_StartReservationRenewalFailed
+        End With
+    End Sub
+
+    ''' <summary>The licences were checked in: the window locks until a licence is borrowed again.</summary>
+    Private Sub OnCheckInComplete(sender As Object, e As EventArgs)
+        If Me.InvokeRequired Then
+            Me.Invoke(Sub() OnCheckInComplete(sender, e))
+            Return
+        End If
+        AegisLicense_BlockPrivileges(True)
+    End Sub
+
+    ''' <summary>The warning of licences about to expire; the day it was shown is kept for the daily frequency.</summary>
+    Private Sub OnLicenseExpiryWarning(sender As Object, e As SimpleMessageEventArgs)
+        If Me.InvokeRequired Then
+            Me.Invoke(Sub() OnLicenseExpiryWarning(sender, e))
+            Return
+        End If
+        m_notify(e.Message)
+        If GlobalSettings?.LicenseSettings IsNot Nothing Then GlobalSettings.LicenseSettings.LastWarningMessage = Date.Now
+    End Sub
+
+    ''' <summary>The Connect button of the licensing ribbon opens the licensing wizard.</summary>
+    Private Sub btn_aegis_license_connection_Click(sender As Object, e As EventArgs) Handles btn_aegis_license_connection.Click
+        CompleteLicenseManagerSetup(True, True)
+    End Sub
 
     Private Async Sub ConfigAndUnlockDongleLicensedApplication(sender As Object, e As EventArgs)
 

@@ -25,7 +25,7 @@ Partial Public Class Main
     Private Async Function Connection() As Task
         ' With a licence already loaded, validation is skipped and only the version labels are
         ' refreshed.
-        If m_Context.License IsNot Nothing Then
+        If GlobalSettings?.License IsNot Nothing Then
             setVersionInfoToLabels()
         Else
             Await AegisLicenseManager.ValidateLicenseState()

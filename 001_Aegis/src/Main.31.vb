@@ -12,6 +12,11 @@ Partial Public Class Main
 
 #Region "Private methods"
 
+    Private myLicensingWizard As AegisLicensingWizard
+    ''' <summary>Set when read-only mode was chosen in the wizard, so the designer licence is checked once more.</summary>
+    Private myCheckDesignerLicense As Boolean
+    Private myForceClose As Boolean
+
     ''' <summary>
     ''' Async Sub cannot be awaited, so callers continue before the wizard result is handled, and
     ''' exceptions from here do not reach them.
@@ -21,9 +26,9 @@ Partial Public Class Main
         Logger.Debug("Displaying license wizard")
         ' Check-in events are unhooked while the wizard runs, so check-ins made by the wizard do
         ' not reach this window's handlers. They are hooked again once the dialog closes.
-        RemoveHandler AegisLicenseManager.ClientServerLicenseManager.CheckInComplete, AddressOf LicenseManager_CheckInComplete
-        RemoveHandler AegisLicenseManager.ClientServerLicenseManager.CheckInFailed, AddressOf LicenseManager_CheckInFailed
-        myLicensingWizard = New AegisLicensingWizard(mySystemSettings, CheckOutLicense, ShowLicenseWizard)
+        RemoveHandler AegisLicenseManager.ClientServerLicenseManager.CheckInComplete, AddressOf OnCheckInComplete
+        RemoveHandler AegisLicenseManager.ClientServerLicenseManager.CheckInFailed, AddressOf AegisLicensingManager_StartReservationRenewalFailed
+        myLicensingWizard = New AegisLicensingWizard(GlobalSettings, CheckOutLicense, ShowLicenseWizard)
         ' Monitoring is paused before the modal dialog. It is started again only in the third
         ' branch below, and only when it is not already running.
         AegisLicenseManager.ClientServerLicenseManager.PauseMonitoringLicenses()
@@ -31,10 +36,10 @@ Partial Public Class Main
         ' The active form, when there is one, owns the wizard, so the wizard stays above any
         ' dialog that is already open.
         myLicensingWizard.ShowDialog(If(ActiveForm IsNot Nothing, ActiveForm, Me))
-        AddHandler AegisLicenseManager.ClientServerLicenseManager.CheckInComplete, AddressOf LicenseManager_CheckInComplete
-        AddHandler AegisLicenseManager.ClientServerLicenseManager.CheckInFailed, AddressOf LicenseManager_CheckInFailed
+        AddHandler AegisLicenseManager.ClientServerLicenseManager.CheckInComplete, AddressOf OnCheckInComplete
+        AddHandler AegisLicenseManager.ClientServerLicenseManager.CheckInFailed, AddressOf AegisLicensingManager_StartReservationRenewalFailed
 
-        Dim CheckDesignerAvailable As Boolean = Await LicensingService.Client.IsDesignerAvailable()
+        Dim CheckDesignerAvailable As Boolean = Await LicensingService.Client.HasAnalyzerOrDesignerOnlyLicenseAsync()
         Logger.Debug("CheckDesignerAvailable set to {0}", CheckDesignerAvailable)
 
         If myLicensingWizard.FormResult = LicensingEnums.Result.CloseAegis Then
@@ -43,7 +48,7 @@ Partial Public Class Main
 
         ElseIf myLicensingWizard.FormResult = LicensingEnums.Result.ReadOnlyAegis Then
             Logger.Debug("")
-            myReadOnlyMode = True
+            AegisLicense_BlockPrivileges(True)
             ' Read-only mode sets this flag so that CheckDesignerLicense checks the designer
             ' licence once instead of closing the window.
             myCheckDesignerLicense = True
@@ -55,25 +60,25 @@ Partial Public Class Main
                 AegisLicenseManager.ClientServerLicenseManager.StartMonitoringLicenses(LicensingEnums.AegisLicenseModules.None)
             End If
             AegisLicenseManager.ClientServerLicenseManager.ModulesToMaintain = Await AegisLicenseManager.ClientServerLicenseManager.GetCurrentAegisLicenseModules()
-            If mySystemSettings IsNot Nothing Then
-                mySystemSettings.SetLicense(Await AegisLicenseManager.ClientServerLicenseManager.GetCurrentAegisLicense())
+            If GlobalSettings IsNot Nothing Then
+                GlobalSettings.SetLicense(Await AegisLicenseManager.ClientServerLicenseManager.GetCurrentAegisLicense())
             End If
-            EnableDisable()
+            Await ConfigAndUnlockLicensedApplicationAsync()
 
         Else
             Logger.Debug("No showing of license wizard")
-            With mySystemSettings.LicenseSettings
+            With GlobalSettings.LicenseSettings
                 .DefaultModules = Await AegisLicenseManager.ClientServerLicenseManager.GetCurrentAegisLicenseModules()
             End With
             AegisLicenseManager.ClientServerLicenseManager.MaintainCertificates(LicensingEnums.AegisLicenseModules.None)
             AegisLicenseManager.ClientServerLicenseManager.ModulesToMaintain = Await AegisLicenseManager.ClientServerLicenseManager.GetCurrentAegisLicenseModules()
-            If mySystemSettings IsNot Nothing Then
-                mySystemSettings.SetLicense(Await AegisLicenseManager.ClientServerLicenseManager.GetCurrentAegisLicense())
+            If GlobalSettings IsNot Nothing Then
+                GlobalSettings.SetLicense(Await AegisLicenseManager.ClientServerLicenseManager.GetCurrentAegisLicense())
             End If
             Logger.Debug("Exiting Aegis")
             ' Automatic renewal is switched on only on this path.
             calmeZo.Licensing.Common.Base.Settings.Instance.AutomaticallyRenewLicenses = True
-            EnableDisable()
+            Await ConfigAndUnlockLicensedApplicationAsync()
         End If
     End Sub
 
@@ -96,9 +101,9 @@ Partial Public Class Main
             Logger.Debug("")
             ' Without a valid designer licence, the licence is dropped and the change applied, and
             ' the window stays open.
-            mySystemSettings.SetLicense(Nothing)
+            GlobalSettings.SetLicense(Nothing)
             Logger.Debug("")
-            ApplyLicenseChanges()
+            Await ConfigAndUnlockLicensedApplicationAsync()
         Else
             Logger.Debug("")
             ' This is set before Close(), so it is already in place when the closing events run.

@@ -19,7 +19,7 @@ Partial Public Class Main
         Dim IsBorrowed = Await GetBorrowedTask
         ' This is false when there is no user, no licence settings, or read-only mode at start-up.
         ' In that case both borrow and return stay disabled, whatever the server reports.
-        Dim isEnabled As Boolean = CurrentUser IsNot Nothing AndAlso CurrentUser.LicenseSettings IsNot Nothing AndAlso Not CurrentUser.LicenseSettings.ReadOnlyModeOnStartup
+        Dim isEnabled As Boolean = myu IsNot Nothing AndAlso myu.LicenseSettings IsNot Nothing AndAlso Not myu.LicenseSettings.ReadOnlyModeOnStartup
         Me.btn_borrow_analyzer.Enabled = Not IsBorrowed AndAlso isEnabled
         Me.btn_return_analyzer.Enabled = IsBorrowed AndAlso isEnabled
         If Not IsBorrowed Then
@@ -56,11 +56,11 @@ Partial Public Class Main
     End Sub
 
     Private Async Sub RequestExit(sender As Object, e As EventArgs)
-        If CurrentUser.ActiveProject.IsDirty Then
+        If myu.ActiveProject.IsDirty Then
             Dim toSaveProject = AskToSaveChanges(My.Resources.UI_Strings.str_Exiting_Aegis_Save_Changes, My.Resources.UI_Strings.str_Do_you_wish_to_save_the_changes_made_to)
             If toSaveProject = DialogResult.Yes Then
                 Try
-                    CurrentUser.ActiveProject.Save()
+                    myu.ActiveProject.Save()
                 Catch ex As UnauthorizedAccessException
                     Dim btn = ShowAccessDeniedDialog(ex)
                     ' Cancel or Ignore keeps the app open. Any other button continues the exit
@@ -73,7 +73,7 @@ Partial Public Class Main
                 Return
             Else
                 'Mark project not dirty since they don't wish to override any changes.
-                CurrentUser.ActiveProject.IsDirty = False
+                myu.ActiveProject.IsDirty = False
             End If
         End If
 
@@ -113,7 +113,7 @@ Partial Public Class Main
         Dim license = Await Licensing.Managers.AegisLicenseManager.ClientServerLicenseManager.GetCurrentAegisLicense
         Dim updatedLicense As New AegisLicense(license)
 
-        CurrentUser.SetLicense(updatedLicense)
+        myu.SetLicense(updatedLicense)
 
         Logger.Debug(My.Resources.UI_Strings.str_Updating_user_license_file_on_disk)
 

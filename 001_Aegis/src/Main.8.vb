@@ -29,7 +29,7 @@ Partial Public Class Main
 
         ' With no active project the flag is False, so every tooltip is built as for an
         ' editable project.
-        Dim isReadOnly As Boolean = If(ActiveProject IsNot Nothing, ActiveProject.ReadOnlyMode, False)
+        Dim isReadOnly As Boolean = If(myu.ActiveProject IsNot Nothing, myu.ActiveProject.ReadOnlyMode, False)
 
         With SuperTooltip1
             ' Each call passes the title, the body text, the read-only flag and the item the
@@ -207,12 +207,12 @@ Partial Public Class Main
             ' UI_Strings. A change to these strings has to be made there.
             .SetSuperTooltip(btn_analyzer_license,
                              Main.NotesToolTipCreator(String.Empty,
-                                                      USR.My.Resources.Alerts.AnalyzerOptions.LicenseButtonTooltipText,
+                                                      AnalyzerOptions.LicenseButtonTooltipText,
                                                       isReadOnly, btn_analyzer_license))
 
             .SetSuperTooltip(btn_view_field,
                              Main.NotesToolTipCreator(String.Empty,
-                                                      USR.My.Resources.Alerts.AnalyzerOptions.ViewFieldButtonTooltipText,
+                                                      AnalyzerOptions.ViewFieldButtonTooltipText,
                                                       isReadOnly, btn_view_field))
 
             .SetSuperTooltip(btn_manage_blasts,

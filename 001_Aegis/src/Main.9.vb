@@ -6,7 +6,11 @@ Imports DevComponents.DotNetBar
 Partial Public Class Main
     Inherits DevComponents.DotNetBar.Office2007RibbonForm
 
-    Private Sub MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private ringSetReportGallery As ReportGalleryBuilder2
+    Private blastReportGallery As ReportGalleryBuilder2
+    Private scenarioReportGallery As ReportGalleryBuilder2
+
+    Private Sub MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         AssignDefaultRepository()
         InitializeMenus()
@@ -75,15 +79,15 @@ Partial Public Class Main
         mi_sort_hole_list_cw.Checked = myu.Theme.SortHoleListingsTableCW
 
         ' The handler is raised for any Theme property change, not only the sort order.
-        AddHandler myu.Theme.PropertyChanged, AddressOf On_HoleLayoutSortOrder_Changed
+        AddHandler myu.Theme.PropertyChanged, AddressOf _theme_PropertyChanged
 
-        AddHandler MeshSelectionState.getInstance().MeshSelected, AddressOf On_MeshSelected_TriggerAction
+        AddHandler MeshSelectionState.getInstance().MeshSelected, AddressOf ShowMeshProperties
 
-        myStateManager = New StateManager(Me.CadViewport, myu, Me)
+        StateManager = New StateManager(Me.CadViewport, myu, Me)
 
         ' Each tool state is tied to a button or menu item. The same state instance may be
         ' registered with both, as with the reference line, target line and polyline states.
-        With myStateManager
+        With StateManager
             .AddState(MeshSelectionState.getInstance, Me.WireframePropertiesButton)
             .AddState(TransparencyToggleState.getInstance(), ToggleTransparencyButton)
             .AddState(SpecifyMeshState.getInstance(AegisMesh.MeshType.Void), SelectVoidsButton)
@@ -116,18 +120,18 @@ Partial Public Class Main
         ' list rather than copying it, so later edits through recentDocumentsList change
         ' myu.RecentDocuments too.
         myu.RecentDocuments.Sort(Function(a, b) Path.GetFileNameWithoutExtension(a.FileName).CompareTo(Path.GetFileNameWithoutExtension(b.FileName)))
-        recentDocumentsList = New BindingList(Of ProjectHeader)(myu.RecentDocuments)
+        ProjectHeaders = New BindingList(Of ProjectHeader)(myu.RecentDocuments)
 
-        InitializeRecentFilesList()
+        UpdateRecentDocuments()
         ' Attached only after InitializeRecentFilesList has run, so that call never reaches
-        ' OnRecentDocumentsListChanged.
-        AddHandler recentDocumentsList.ListChanged, AddressOf OnRecentDocumentsListChanged
+        ' ProjectListChanged.
+        AddHandler ProjectHeaders.ListChanged, AddressOf ProjectListChanged
 
-        longSectionLayoutControl = New StopeLayoutControl(myu, Me, myStateManager, StopeLayoutControl.ViewType.LongSection)
-        planViewLayoutControl = New StopeLayoutControl(myu, Me, myStateManager, StopeLayoutControl.ViewType.PlanView)
-        stopeLayoutGrid = New StopeLayoutGrid(myu, Me)
+        StopeLayoutControl = New StopeLayoutControl(myu, Me, StateManager, StopeLayoutControl.ViewType.LongSection)
+        StopeLayoutControl_other = New StopeLayoutControl(myu, Me, StateManager, StopeLayoutControl.ViewType.PlanView)
+        StopeLayoutGridControl = New StopeLayoutGrid(myu, Me)
 
-        holeLayoutControl = New HoleLayoutControl(myu, Me, myStateManager)
+        holeLayoutControl = New HoleLayoutControl(myu, Me, StateManager)
 
         holeGridControl = New HoleGridControl(myu, Me)
 
@@ -136,19 +140,19 @@ Partial Public Class Main
 
         ' Taken out of the form's own Controls so that the dock container is its only host.
         Me.Controls.Remove(CadViewport)
-        viewportDockItem = Me.DotNetBarManager1.CreateDockContainerItem(CadViewport, My.Resources.UI_Strings.str_View, Images.mesh_16x16_blue)
+        mxn = Me.DotNetBarManager1.CreateDockContainerItem(CadViewport, My.Resources.UI_Strings.str_View, Images.mesh_16x16_blue)
         ' Only the viewport is opened in the document site here; the other dock items are created
         ' but not opened.
-        DotNetBarManager1.OpenDockContainerDockSite(viewportDockItem, DevComponents.DotNetBar.eDockSide.Document, Nothing)
+        DotNetBarManager1.OpenDockContainerDockSite(mxn, DevComponents.DotNetBar.eDockSide.Document, Nothing)
 
-        longSectionDockItem = Me.DotNetBarManager1.CreateDockContainerItem(longSectionLayoutControl, My.Resources.UI_Strings.str_Long_Section_View, Nothing)
-        planViewDockItem = Me.DotNetBarManager1.CreateDockContainerItem(planViewLayoutControl, My.Resources.UI_Strings.str_Plan_View, Nothing)
-        stopeLayoutTableDockItem = Me.DotNetBarManager1.CreateDockContainerItem(stopeLayoutGrid, My.Resources.UI_Strings.str_Stope_Layout_Table, Nothing)
+        mxo = Me.DotNetBarManager1.CreateDockContainerItem(StopeLayoutControl, My.Resources.UI_Strings.str_Long_Section_View, Nothing)
+        mxp = Me.DotNetBarManager1.CreateDockContainerItem(StopeLayoutControl_other, My.Resources.UI_Strings.str_Plan_View, Nothing)
+        mxs = Me.DotNetBarManager1.CreateDockContainerItem(StopeLayoutGridControl, My.Resources.UI_Strings.str_Stope_Layout_Table, Nothing)
 
-        holeLayoutDockItem = Me.DotNetBarManager1.CreateDockContainerItem(holeLayoutControl, My.Resources.UI_Strings.str_Hole_Layout_View, Nothing)
-        holeGridDockItem = Me.DotNetBarManager1.CreateDockContainerItem(holeGridControl, My.Resources.UI_Strings.str_Holes2, Nothing)
-        chargeGridDockItem = Me.DotNetBarManager1.CreateDockContainerItem(chargeGrid, My.Resources.UI_Strings.str_Charges2, Nothing)
-        primingPointGridDockItem = Me.DotNetBarManager1.CreateDockContainerItem(primingPointGrid, My.Resources.UI_Strings.str_Priming_Points1, Nothing)
+        mxq = Me.DotNetBarManager1.CreateDockContainerItem(holeLayoutControl, My.Resources.UI_Strings.str_Hole_Layout_View, Nothing)
+        mxr = Me.DotNetBarManager1.CreateDockContainerItem(holeGridControl, My.Resources.UI_Strings.str_Holes2, Nothing)
+        mxt = Me.DotNetBarManager1.CreateDockContainerItem(chargeGrid, My.Resources.UI_Strings.str_Charges2, Nothing)
+        mxu = Me.DotNetBarManager1.CreateDockContainerItem(primingPointGrid, My.Resources.UI_Strings.str_Priming_Points1, Nothing)
 
         Me.AllowDrop = True
         CadViewport.AllowDrop = True
@@ -161,13 +165,13 @@ Partial Public Class Main
         AddHandler holeLayoutControl.DragEnter, AddressOf CheckforCivilProject
         AddHandler holeLayoutControl.DragDrop, AddressOf ProcessCivilProjectData
 
-        longSectionLayoutControl.AllowDrop = True
-        AddHandler longSectionLayoutControl.DragEnter, AddressOf CheckforCivilProject
-        AddHandler longSectionLayoutControl.DragDrop, AddressOf ProcessCivilProjectData
+        StopeLayoutControl.AllowDrop = True
+        AddHandler StopeLayoutControl.DragEnter, AddressOf CheckforCivilProject
+        AddHandler StopeLayoutControl.DragDrop, AddressOf ProcessCivilProjectData
 
-        planViewLayoutControl.AllowDrop = True
-        AddHandler planViewLayoutControl.DragEnter, AddressOf CheckforCivilProject
-        AddHandler planViewLayoutControl.DragDrop, AddressOf ProcessCivilProjectData
+        StopeLayoutControl_other.AllowDrop = True
+        AddHandler StopeLayoutControl_other.DragEnter, AddressOf CheckforCivilProject
+        AddHandler StopeLayoutControl_other.DragDrop, AddressOf ProcessCivilProjectData
 
         InitializeViewCombobox()
 
@@ -175,19 +179,19 @@ Partial Public Class Main
 
         CadViewport.WorkingPlaneLocked = False
 
-        AddHandler myu.Theme.PlannedHoleOverlaySettings.PropertyChanged, AddressOf OnPlannedHoleOverlaySettingsPropertyChanged
+        AddHandler myu.Theme.PlannedHoleOverlaySettings.PropertyChanged, AddressOf Main_DocumentActivated
 
-        slotGalleryBuilder = SlotGalleryBuilder2.GetInstance()
-        slotGalleryBuilder.AttachToButtonSpecial(slotPatternButton, ringRibbonChunk.Font)
+        mxz = SlotGalleryBuilder2.GetInstance()
+        mxz.AttachToButtonSpecial(slotPatternButton, ringRibbonChunk.Font)
 
         ' GetInstance returns a shared builder, so handlers from an earlier load would still be
         ' attached; removing first keeps exactly one subscription. RemoveHandler with a new
         ' delegate works because delegates compare equal by target and method.
-        RemoveHandler slotGalleryBuilder.ItemSelected, (New GalleryBuilder2(Of UUBase.Common.Core.SlotPattern).ItemSelectedEventHandler(AddressOf OnSetActiveSlotPattern))
-        RemoveHandler slotGalleryBuilder.ItemNewOrEditInvoked, AddressOf OnItemNewOrEditInvoked
+        RemoveHandler mxz.ItemSelected, (New GalleryBuilder2(Of UUBase.Common.Core.SlotPattern).ItemSelectedEventHandler(AddressOf OnSetActiveSlotPattern))
+        RemoveHandler mxz.ItemNewOrEditInvoked, AddressOf OnItemNewOrEditInvoked
 
-        AddHandler slotGalleryBuilder.ItemSelected, (New GalleryBuilder2(Of UUBase.Common.Core.SlotPattern).ItemSelectedEventHandler(AddressOf OnSetActiveSlotPattern))
-        AddHandler slotGalleryBuilder.ItemNewOrEditInvoked, AddressOf OnItemNewOrEditInvoked
+        AddHandler mxz.ItemSelected, (New GalleryBuilder2(Of UUBase.Common.Core.SlotPattern).ItemSelectedEventHandler(AddressOf OnSetActiveSlotPattern))
+        AddHandler mxz.ItemNewOrEditInvoked, AddressOf OnItemNewOrEditInvoked
 
         ringSetReportGallery = New ReportGalleryBuilder2(Report.ReportType.RingSetReport)
 
@@ -206,27 +210,27 @@ Partial Public Class Main
         AddHandler scenarioReportGallery.ReportNewOrEditInvoked, AddressOf On_ReportNewOrEditInvoked
 
         ' Unlike the other report galleries, this one is not attached to a ribbon button.
-        projectReportGallery = New ReportGalleryBuilder2(Report.ReportType.ProjectReport)
-        AddHandler projectReportGallery.ItemSelected, AddressOf On_ReportGallery_ItemSelected
-        AddHandler projectReportGallery.ReportNewOrEditInvoked, AddressOf On_ReportNewOrEditInvoked
+        mxv = New ReportGalleryBuilder2(Report.ReportType.ProjectReport)
+        AddHandler mxv.ItemSelected, AddressOf On_ReportGallery_ItemSelected
+        AddHandler mxv.ReportNewOrEditInvoked, AddressOf On_ReportNewOrEditInvoked
 
-        legendGallery = New GalleryBuilder2(Of UUBase.Common.Core.Legend)(myu.Legends, My.Resources.UI_Strings.str_Legend, My.Resources.UI_Strings.str_calmeZo_Aegis_Legend_Legend_Legend) With {.HeaderText = My.Resources.UI_Strings.str_Legends}
-        legendGallery.AttachToCombo(legendComboBox, LegendComboOptions)
-        AddHandler legendGallery.ItemNewOrEditInvoked, AddressOf OnLegendNewOrEditInvoked
-        AddHandler legendGallery.ItemSelected, AddressOf OnLegendSelected
+        mya = New GalleryBuilder2(Of UUBase.Common.Core.Legend)(myu.Legends, My.Resources.UI_Strings.str_Legend, My.Resources.UI_Strings.str_calmeZo_Aegis_Legend_Legend_Legend) With {.HeaderText = My.Resources.UI_Strings.str_Legends}
+        mya.AttachToCombo(legendComboBox, LegendComboOptions)
+        AddHandler mya.ItemNewOrEditInvoked, AddressOf LegendGallery_PropertiesClicked
+        AddHandler mya.ItemSelected, AddressOf LegendGallery_ItemClicked
 
         ' Both providers list the same Rocks collection of the active repository.
-        activeOreProvider = New ComboBoxProviderManager2(Of UUBase.Common.Core.Rock)(ActiveOreComboBox, myu.ActiveRepository.Rocks)
-        AddHandler activeOreProvider.ItemSelected, AddressOf OnActiveOreSelected
-        activeHostRockProvider = New ComboBoxProviderManager2(Of UUBase.Common.Core.Rock)(ActiveHostRockComboBox, myu.ActiveRepository.Rocks)
-        AddHandler activeHostRockProvider.ItemSelected, AddressOf OnActiveHostRockSelected
+        myb = New ComboBoxProviderManager2(Of UUBase.Common.Core.Rock)(ActiveOreComboBox, myu.ActiveRepository.Rocks)
+        AddHandler myb.ItemSelected, AddressOf _AegisProjectTreeControl_OreChanged
+        myc = New ComboBoxProviderManager2(Of UUBase.Common.Core.Rock)(ActiveHostRockComboBox, myu.ActiveRepository.Rocks)
+        AddHandler myc.ItemSelected, AddressOf _AegisProjectTreeControl_HostRockChanged
 
         InitializeBackstageView()
 
         ' The handler is attached before Load, so items loaded from the folder already report
         ' selections.
         customViewProvider = New CustomViewProvider2(Path.Combine(ProjectConstants.DefaultRootFolder, "CustomViews"), CustomViewsComboBox)
-        AddHandler customViewProvider.ItemSelected, AddressOf OnCustomViewSelected
+        AddHandler customViewProvider.ItemSelected, AddressOf CustomViewProviderSelected
         customViewProvider.Load()
 
         ' The quality is stored as text; a missing key or a value that is not an integer leaves

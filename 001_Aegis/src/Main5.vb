@@ -74,7 +74,7 @@ Partial Public Class Main
     ''' <remarks></remarks>
     Private Sub handleXyzChangedEvent(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs) Handles AnalyzerOptions.XyzChanged
         ' Logs every notification, including property names that no case below handles.
-        Log.Debug("XyzChanged: {propName}", e.PropertyName)
+        Logger.Debug("XyzChanged: {propName}", e.PropertyName)
         ' Case labels must match the raised property names exactly, including case. Any name not
         ' listed here is ignored and changes nothing on the ribbon.
         Select Case e.PropertyName
@@ -137,36 +137,36 @@ Partial Public Class Main
                 ' The tooltip is rebuilt only when the image changes. Title and text are read at
                 ' that moment, so changing them alone does not refresh the tooltip. The tooltip
                 ' also depends on which tab is active when the event fires.
-                SuperTooltip1.SetSuperTooltip(btn_analyzer_license, getSuperTooltipInfoWatermark(getTooltipInfoByString(AnalyzerOptions.LicenseButtonTooltipTitle, Not IsLicensingTabCategory, btn_analyzer_license), AnalyzerOptions.LicenseButtonTooltipText, AnalyzerOptions.LicenseButtonImage, False, Nothing))
+                SuperTooltip1.SetSuperTooltip(btn_analyzer_license, NotesToolTipCreator(setuptypestr(AnalyzerOptions.LicenseButtonTooltipTitle, Not IsLicensingTabCategory, btn_analyzer_license), AnalyzerOptions.LicenseButtonTooltipText, AnalyzerOptions.LicenseButtonImage, False, Nothing))
 
             Case "CostModelManagerImage"
                 btn_cost_model_manager.Image = AnalyzerOptions.CostModelManagerImage
                 ' Same pattern as the license button: the tooltip is rebuilt from the current
                 ' title, text and image.
-                SuperTooltip1.SetSuperTooltip(btn_cost_model_manager, getSuperTooltipInfoWatermark(getTooltipInfoByString(AnalyzerOptions.CostModelManagerTooltipTitle, Not IsLicensingTabCategory, btn_cost_model_manager), AnalyzerOptions.CostModelManagerTooltipText, AnalyzerOptions.CostModelManagerImage, False, Nothing))
+                SuperTooltip1.SetSuperTooltip(btn_cost_model_manager, NotesToolTipCreator(setuptypestr(AnalyzerOptions.CostModelManagerTooltipTitle, Not IsLicensingTabCategory, btn_cost_model_manager), AnalyzerOptions.CostModelManagerTooltipText, AnalyzerOptions.CostModelManagerImage, False, Nothing))
             Case "ApplyCostsImage"
                 btn_apply_cost_model.Image = AnalyzerOptions.ApplyCostsImage
-                SuperTooltip1.SetSuperTooltip(btn_apply_cost_model, getSuperTooltipInfoWatermark(getTooltipInfoByString(AnalyzerOptions.ApplyCostsTooltipTitle, Not IsLicensingTabCategory, btn_apply_cost_model), AnalyzerOptions.ApplyCostsTooltipText, AnalyzerOptions.ApplyCostsImage, False, Nothing))
+                SuperTooltip1.SetSuperTooltip(btn_apply_cost_model, NotesToolTipCreator(setuptypestr(AnalyzerOptions.ApplyCostsTooltipTitle, Not IsLicensingTabCategory, btn_apply_cost_model), AnalyzerOptions.ApplyCostsTooltipText, AnalyzerOptions.ApplyCostsImage, False, Nothing))
             Case "ScenarioCostsImage"
                 btn_scenario_costs.Image = AnalyzerOptions.ScenarioCostsImage
-                SuperTooltip1.SetSuperTooltip(btn_scenario_costs, getSuperTooltipInfoWatermark(getTooltipInfoByString(AnalyzerOptions.ScenarioCostsTooltipTitle, Not IsLicensingTabCategory, btn_scenario_costs), AnalyzerOptions.ScenarioCostsTooltipText, AnalyzerOptions.ScenarioCostsImage, False, Nothing))
+                SuperTooltip1.SetSuperTooltip(btn_scenario_costs, NotesToolTipCreator(setuptypestr(AnalyzerOptions.ScenarioCostsTooltipTitle, Not IsLicensingTabCategory, btn_scenario_costs), AnalyzerOptions.ScenarioCostsTooltipText, AnalyzerOptions.ScenarioCostsImage, False, Nothing))
 
             Case "AdvancedIsosurfaceButtonImage"
 
                 ' This case refreshes only the tooltip. The button image is not assigned here.
-                SuperTooltip1.SetSuperTooltip(btn_analyzer_advanced_isosurface, getSuperTooltipInfoWatermark(getTooltipInfoByString(AnalyzerOptions.AdvancedIsosurfaceButtonTooltipTitle, Not IsLicensingTabCategory, btn_analyzer_advanced_isosurface), AnalyzerOptions.AdvancedIsosurfaceButtonTooltipText, AnalyzerOptions.AdvancedIsosurfaceButtonImage, False, Nothing))
+                SuperTooltip1.SetSuperTooltip(btn_analyzer_advanced_isosurface, NotesToolTipCreator(setuptypestr(AnalyzerOptions.AdvancedIsosurfaceButtonTooltipTitle, Not IsLicensingTabCategory, btn_analyzer_advanced_isosurface), AnalyzerOptions.AdvancedIsosurfaceButtonTooltipText, AnalyzerOptions.AdvancedIsosurfaceButtonImage, False, Nothing))
 
             Case "BreakButtonImage"
                 btn_break_workbook.Image = AnalyzerOptions.BreakButtonImage
-                SuperTooltip1.SetSuperTooltip(btn_break_workbook, getSuperTooltipInfoWatermark(getTooltipInfoByString(AnalyzerOptions.BreakButtonTooltipTitle, Not IsLicensingTabCategory, btn_break_workbook), AnalyzerOptions.BreakButtonTooltipText, AnalyzerOptions.BreakButtonImage, False, Nothing))
+                SuperTooltip1.SetSuperTooltip(btn_break_workbook, NotesToolTipCreator(setuptypestr(AnalyzerOptions.BreakButtonTooltipTitle, Not IsLicensingTabCategory, btn_break_workbook), AnalyzerOptions.BreakButtonTooltipText, AnalyzerOptions.BreakButtonImage, False, Nothing))
 
             Case "GenerateFieldButtonImage"
                 btn_create_field.Image = AnalyzerOptions.GenerateFieldButtonImage
-                SuperTooltip1.SetSuperTooltip(btn_create_field, getSuperTooltipInfoWatermark(getTooltipInfoByString(AnalyzerOptions.GenerateFieldButtonTooltipTitle, Not IsLicensingTabCategory, btn_create_field), AnalyzerOptions.GenerateFieldButtonTooltipText, AnalyzerOptions.GenerateFieldButtonImage, False, Nothing))
+                SuperTooltip1.SetSuperTooltip(btn_create_field, NotesToolTipCreator(setuptypestr(AnalyzerOptions.GenerateFieldButtonTooltipTitle, Not IsLicensingTabCategory, btn_create_field), AnalyzerOptions.GenerateFieldButtonTooltipText, AnalyzerOptions.GenerateFieldButtonImage, False, Nothing))
 
             Case "MeshFieldButtonImage"
                 btn_mesh_field.Image = AnalyzerOptions.MeshFieldButtonImage
-                SuperTooltip1.SetSuperTooltip(btn_mesh_field, getSuperTooltipInfoWatermark(getTooltipInfoByString(AnalyzerOptions.MeshFieldButtonTooltipTitle, Not IsLicensingTabCategory, btn_mesh_field), AnalyzerOptions.MeshFieldButtonTooltipText, AnalyzerOptions.MeshFieldButtonImage, False, Nothing))
+                SuperTooltip1.SetSuperTooltip(btn_mesh_field, NotesToolTipCreator(setuptypestr(AnalyzerOptions.MeshFieldButtonTooltipTitle, Not IsLicensingTabCategory, btn_mesh_field), AnalyzerOptions.MeshFieldButtonTooltipText, AnalyzerOptions.MeshFieldButtonImage, False, Nothing))
 
             Case "ViewFieldButtonText"
                 btn_view_field.Text = AnalyzerOptions.ViewFieldButtonText
@@ -185,7 +185,7 @@ Partial Public Class Main
                 btn_view_field.Image = AnalyzerOptions.ViewFieldButtonImage
                 ' The tooltip takes the current tab state into account, like the other image
                 ' cases.
-                SuperTooltip1.SetSuperTooltip(btn_view_field, getSuperTooltipInfoWatermark(getTooltipInfoByString(AnalyzerOptions.ViewFieldButtonTooltipTitle, Not IsLicensingTabCategory, btn_view_field), AnalyzerOptions.ViewFieldButtonTooltipText, AnalyzerOptions.ViewFieldButtonImage, False, Nothing))
+                SuperTooltip1.SetSuperTooltip(btn_view_field, NotesToolTipCreator(setuptypestr(AnalyzerOptions.ViewFieldButtonTooltipTitle, Not IsLicensingTabCategory, btn_view_field), AnalyzerOptions.ViewFieldButtonTooltipText, AnalyzerOptions.ViewFieldButtonImage, False, Nothing))
 
         End Select
     End Sub

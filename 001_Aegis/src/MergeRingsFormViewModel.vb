@@ -32,6 +32,11 @@ Public Class MergeRingsFormViewModel
   End Sub
 
 
+  ''' <summary>The help has no topic of its own for merging rings: it opens at its start.</summary>
+  Public Sub OpenHelp()
+    AegisHelp.ShowHelp()
+  End Sub
+
   Public Sub New(ringset As RingSet, rings As IEnumerable(Of RingEntity))
     _mergingRings = rings
     _parentRingSet = ringset

@@ -30,13 +30,13 @@ Public Class MeshCleanState
         ' The singleton keeps its selection between uses, so it is cleared on every entry.
         Me.SelectionSet.Clear()
         ActiveViewport.SelectionMode = True
-        ActiveViewport.showHint(String.Format(My.Resources.UI_Strings.str_Select_meshes_to_Clean_Right_Click, Environment.NewLine), Nothing, My.Resources.az.info_24x24, 92)
+        ActiveViewport.showHint(String.Format(My.Resources.UI_Strings.str_Select_meshes_to_Clean_Right_Click, Environment.NewLine), Nothing, My.Resources.info_24x24, 92)
         AddHandler ActiveViewport.SelectionChanged, AddressOf vp_SelectionChanged
 
         ' All meshes start dimmed, and only the picked ones are raised to bright, so the
         ' current selection stays visible.
         For Each m In GlobalSettings.ActiveProject.CADMeshes
-            m.brightness = Intensity.invisible
+            m.brightness = Intensity.Dark
         Next
     End Sub
 
@@ -57,7 +57,7 @@ Public Class MeshCleanState
                 If Me.SelectionSet.Contains(mesh) Then
                     'Mesh already selected - Deselect
                     Me.SelectionSet.Remove(mesh)
-                    mesh.brightness = Intensity.invisible
+                    mesh.brightness = Intensity.Dark
                 Else
                     'Mesh not selected - Select
                     Me.SelectionSet.Add(mesh)
@@ -70,7 +70,7 @@ Public Class MeshCleanState
         ElseIf cadEntities.Count > 1 Then
             ' This handler only handles picks of a single entity, so more than one selected
             ' entity raises an exception.
-            Throw New Exception(My.Resources.Str_expected_1_entity_exception)
+            Throw New Exception(My.Resources.UI_Strings.Str_expected_1_entity_exception)
         End If
     End Sub
 
@@ -109,7 +109,7 @@ Public Class MeshCleanState
                 End If
             Next
 
-            px = My.Resources.az.checkmark_16x16
+            px = My.Resources.checkmark_16x16
             Dim meshesStr As String
             ' The plural wording is used only when more than one mesh was flipped. With one
             ' flipped mesh, the singular form is used.
@@ -145,7 +145,7 @@ Public Class MeshCleanState
             ' info icon replace the checkmark.
             If infoBuilder.Length = 0 Then
                 infoBuilder.Append(My.Resources.UI_Strings.str_No_problems_detected)
-                px = My.Resources.az.info_16x16
+                px = My.Resources.info_16x16
             End If
 
             ' One toast is kept and reused across runs, so later runs call ShowNew on it.

@@ -17,6 +17,10 @@ Partial Public Class MeshSelectionState
         Inherits EventArgs
 
         Public Property SelectedMesh As AegisMesh
+
+        Public Sub New(mesh As AegisMesh)
+            SelectedMesh = mesh
+        End Sub
     End Class
 
     Public Event MeshSelected(sender As Object, e As MeshSelectionEventArgs)
@@ -54,7 +58,7 @@ Partial Public Class MeshSelectionState
             If TypeOf selection(0) Is AegisMesh Then
                 Dim mesh As AegisMesh = CType(selection(0), AegisMesh)
                 If mesh.Type <> AegisMesh.MeshType.NotDirectlyReferenceable Then
-                    mesh.brightness = Intensity.full
+                    mesh.brightness = Intensity.Bright
                     lastMesh = mesh
                     RaiseEvent MeshSelected(Me, New MeshSelectionEventArgs(mesh))
                     Exit Sub

@@ -172,5 +172,9 @@ Public Class MeshSlice
 		Public Outline As List(Of Drawing.PointF)
 		Public Plane As CoordinatePlane3
 		Public BoundingBox As AxisAlignedBoundingBoxF
+
+		Public Sub New(plane As CoordinatePlane3)
+			Me.Plane = plane
+		End Sub
 	End Class
 End Class

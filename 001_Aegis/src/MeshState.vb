@@ -30,7 +30,7 @@ Public Class AssignMeshToBlastState : Inherits UIState
         activeViewport.SelectionMode = True
 
         'assume we start selecting blast
-        activeViewport.showHint(String.Format(My.Resources.UI_Strings.str_Select_Wireframe_to_add_to, Environment.NewLine, GlobalSettings.ActiveProject.ActiveScenario.ActiveBlast.Id), Nothing, eSymbolType.info_24x24, 62)
+        activeViewport.showHint(String.Format(My.Resources.UI_Strings.str_Select_Wireframe_to_add_to, Environment.NewLine, GlobalSettings.ActiveProject.ActiveScenario.ActiveBlast.Id), Nothing, My.Resources.info_24x24, 62)
         AddHandler activeViewport.SelectionChanged, AddressOf _SelectionChanged
 
         For Each m As CADMesh In GlobalSettings.ActiveProject.CADMeshes
@@ -120,11 +120,11 @@ Public Class MeshColorState : Inherits UIState
         SelectionSet.Clear()
 
         activeViewport.SelectionMode = True
-        activeViewport.showHint(String.Format(My.Resources.UI_Strings.str_Select_Wireframes_to_Change_Colour, Environment.NewLine), Nothing, eSymbolType.info_24x24, 92)
+        activeViewport.showHint(String.Format(My.Resources.UI_Strings.str_Select_Wireframes_to_Change_Colour, Environment.NewLine), Nothing, My.Resources.info_24x24, 92)
         AddHandler activeViewport.SelectionChanged, AddressOf _SelectionChanged
 
         For Each m As CADMesh In GlobalSettings.ActiveProject.CADMeshes
-            m.brightness = Intensity.medium
+            m.brightness = Intensity.Dark
         Next
     End Sub
 
@@ -153,7 +153,7 @@ Public Class MeshColorState : Inherits UIState
                         ' duplicates. Bright marks chosen meshes and medium marks the rest.
                         If SelectionSet.Contains(mesh) Then
                             SelectionSet.Remove(mesh)
-                            mesh.brightness = Intensity.medium
+                            mesh.brightness = Intensity.Dark
                         Else
                             SelectionSet.Add(mesh)
                             mesh.brightness = Intensity.bright
@@ -232,12 +232,12 @@ Public Class DeleteMeshState
         SelectionSet.Clear()
 
         activeViewport.SelectionMode = True
-        activeViewport.showHint(String.Format(My.Resources.UI_Strings.str_Select_Wireframes_to_Delete_Right, Environment.NewLine), Nothing, eSymbolType.info_24x24, 92)
+        activeViewport.showHint(String.Format(My.Resources.UI_Strings.str_Select_Wireframes_to_Delete_Right, Environment.NewLine), Nothing, My.Resources.info_24x24, 92)
 
         AddHandler activeViewport.SelectionChanged, AddressOf _SelectionChanged
 
         For Each m As CADMesh In GlobalSettings.ActiveProject.CADMeshes
-            m.brightness = Intensity.medium
+            m.brightness = Intensity.Dark
         Next
     End Sub
 
@@ -264,7 +264,7 @@ Public Class DeleteMeshState
                     If Not mesh.Type = AegisMesh.MeshType.NotDirectlyReferenceable Then
                         If SelectionSet.Contains(mesh) Then
                             SelectionSet.Remove(mesh)
-                            mesh.brightness = Intensity.medium
+                            mesh.brightness = Intensity.Dark
                         Else
                             SelectionSet.Add(mesh)
                             mesh.brightness = Intensity.bright

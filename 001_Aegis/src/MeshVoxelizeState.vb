@@ -33,12 +33,12 @@ Public Class MeshVoxelizeState
     ' This clears a mesh left from a previous run of the shared instance.
     Me.Selection = Nothing
     Viewport.SelectionMode = True
-    Viewport.showHint(String.Format(My.Resources.UI_Strings.str_Select_wireframe_to_preform_CMS, "CMS"), Nothing, My.Resources.DataImages.info_24x24, 92)
+    Viewport.showHint(String.Format(My.Resources.UI_Strings.str_Select_wireframe_to_preform_CMS, "CMS"), Nothing, My.Resources.info_24x24, 92)
 
     AddHandler Viewport.SelectionChanged, AddressOf setSelection
 
     For Each mesh In Me.GlobalSettings.ActiveProject.CADMeshes
-      mesh.brightness = UU_CAD.Intensity.Highlight
+      mesh.brightness = UU_CAD.Intensity.Bright
     Next
   End Sub
 
@@ -51,7 +51,7 @@ Public Class MeshVoxelizeState
     ' With no entities nothing happens, more than one throws, and a single entity that is not a
     ' mesh is ignored.
     If select_range.Count <> 1 Then
-      If select_range.Count > 1 Then Throw New Exception(My.Resources.HeadPropertyGrid_GridLayout.Multi_selection_csv)
+      If select_range.Count > 1 Then Throw New Exception(My.Resources.UI_Strings.Multi_selection_csv)
     ElseIf TypeOf select_range(0) Is AegisMesh Then
       Dim selectedMesh = CType(select_range(0), AegisMesh)
       ' A right press does not select. Right-click ends the state through Click_CAD_Viewport with
@@ -72,7 +72,7 @@ Public Class MeshVoxelizeState
 
     ' Every project mesh was highlighted in beginState, so all are restored here.
     For Each mesh In Me.GlobalSettings.ActiveProject.CADMeshes
-      mesh.brightness = UU_CAD.Intensity.Default
+      mesh.brightness = UU_CAD.Intensity.Normal
     Next
 
     Viewport.SelectionMode = False

@@ -169,13 +169,22 @@ Partial Public Class MeshesRenderer
     Partial Public Class Slice
         Public MeshSlices As List(Of MeshSlice)
         Public Plane As CoordinatePlane3
+
+        Public Sub New(plane As CoordinatePlane3, mesh_slices As List(Of MeshSlice))
+            Me.Plane = plane
+            Me.MeshSlices = mesh_slices
+        End Sub
     End Class
 
     Partial Public Class MeshSlice
         Public AssociatedMesh As Mesh
         Public Segments As List(Of LineSegment)
-        Public Polygons As List(Of Common.Math.Geometry.ComplexPolygonF)
+        Public Polygons As List(Of UUBase.Common.Math.Geometry.ComplexPolygonF)
         Public Outline As List(Of PointF)
+
+        Public Sub New(mesh As Mesh)
+            AssociatedMesh = mesh
+        End Sub
     End Class
 
     Public Property Styles As Dictionary(Of Mesh, PolygonStyle)

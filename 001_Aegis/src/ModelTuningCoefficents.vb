@@ -8,6 +8,31 @@ Public Class ModelTuningCoefficents
   Implements INotifyPropertyChanged
 
   ''' <summary>
+  ''' The default coefficients: scaling beta 1, Heelan n 3, b 1 and a 2, damage alpha 2.5 and
+  ''' beta 1.
+  ''' </summary>
+  Public Sub New()
+  End Sub
+
+  ''' <summary>
+  ''' Coefficients read from a stream written by <see cref="writeToStream"/>: an Int32 version,
+  ''' then the six doubles in their written order.
+  ''' </summary>
+  Public Sub New(ByVal inputStream As System.IO.Stream)
+    ' Not disposed: disposing the reader would close the caller's stream.
+    Dim reader As New BinaryReader(inputStream)
+    Dim version As Integer = reader.ReadInt32()
+    If version >= 1 Then
+      m_scalingBeta = reader.ReadDouble()
+      m_heelanN = reader.ReadDouble()
+      m_heelanB = reader.ReadDouble()
+      m_heelanA = reader.ReadDouble()
+      m_damageAlpha = reader.ReadDouble()
+      m_damageBeta = reader.ReadDouble()
+    End If
+  End Sub
+
+  ''' <summary>
   ''' Change handlers can compare PropertyName with this constant, so it must match the property
   ''' name if the property is renamed.
   ''' </summary>

@@ -28,7 +28,7 @@ Public Class NewPlaneFromElevationState
         saveCamera()
         elevation = Nothing
         ' Point picking starts only from the setView callback, once the front view is in place.
-        getCADControl.setView(UU_CAD.CADViewportControl.ViewTypeEnum.Front, AddressOf SetWorkingPlaneToElevation)
+        getCADControl.setView(UU_CAD.CADViewportControl.ViewTypeEnum.North, AddressOf SetWorkingPlaneToElevation)
     End Sub
 
     Public Overrides Sub endState()
@@ -37,7 +37,7 @@ Public Class NewPlaneFromElevationState
     End Sub
 
     Private Sub SetWorkingPlaneToElevation()
-        getCADControl.showHint(My.Resources.UI_Strings.str_Choose_Plane_Elevation, Nothing, calmeZo.GlobalResources.gr.info_24x24, 48)
+        getCADControl.showHint(My.Resources.UI_Strings.str_Choose_Plane_Elevation, Nothing, My.Resources.info_24x24, 48)
         getCADControl.getPoints(1, AddressOf UserHasDefinedNewPlaneElevation)
     End Sub
 
@@ -63,7 +63,7 @@ Public Class NewPlaneFromElevationState
         getCADControl.SectionView = True ' set to plan view
         getCADControl.DrawArrowHead = True
 
-        getCADControl.showHint(String.Format(My.Resources.UI_Strings.str_Click_Twice_to_Define_Rectangle_to, System.Environment.NewLine), Nothing, calmeZo.GlobalResources.gr.info_24x24, 48 + 14)
+        getCADControl.showHint(String.Format(My.Resources.UI_Strings.str_Click_Twice_to_Define_Rectangle_to, System.Environment.NewLine), Nothing, My.Resources.info_24x24, 48 + 14)
         getCADControl.getBox(AddressOf UserHasDefinedRectangle)
     End Sub
 

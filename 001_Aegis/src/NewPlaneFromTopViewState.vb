@@ -38,7 +38,7 @@ Public Class NewPlaneFromTopViewState
     End Sub
 
     Private Sub ChooseVerticalDirection()
-        getCADControl.showHint(String.Format(My.Resources.UI_Strings.str_Choose_points_to_Define_Vertical, System.Environment.NewLine), Nothing, calmeZo.GlobalResources.gr.info_24x24, 48 + 14)
+        getCADControl.showHint(String.Format(My.Resources.UI_Strings.str_Choose_points_to_Define_Vertical, System.Environment.NewLine), Nothing, My.Resources.info_24x24, 48 + 14)
         getCADControl.getPoints(2, AddressOf DefineVerticalDirection)
     End Sub
 
@@ -67,7 +67,7 @@ Public Class NewPlaneFromTopViewState
 
     Private Sub SelectPlaneExtent()
         getCADControl.SectionView = True  'Set the camera in the plane view
-        getCADControl.showHint(String.Format(My.Resources.UI_Strings.str_Click_Twice_to_Define_Rectangle_to, System.Environment.NewLine), Nothing, calmeZo.GlobalResources.gr.info_24x24, 48 + 14)
+        getCADControl.showHint(String.Format(My.Resources.UI_Strings.str_Click_Twice_to_Define_Rectangle_to, System.Environment.NewLine), Nothing, My.Resources.info_24x24, 48 + 14)
         getCADControl.getBox(AddressOf UserHasDefinedRectangle)
     End Sub
 

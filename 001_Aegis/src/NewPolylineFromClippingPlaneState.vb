@@ -28,7 +28,7 @@ Public Class NewPolylineFromClippingPlaneState
 
         getCADControl.DrawArrowHead = True
 
-        getCADControl.showHint(String.Format(My.Resources.UI_Strings.str_Click_Repeatedly_to_Define_Polyline_Double_Click_to_Stop, System.Environment.NewLine), Nothing, calmeZo.GlobalResources.gr.info_24x24, 48 + 14)
+        getCADControl.showHint(String.Format(My.Resources.UI_Strings.str_Click_Repeatedly_to_Define_Polyline_Double_Click_to_Stop, System.Environment.NewLine), Nothing, My.Resources.info_24x24, 48 + 14)
         ' A count of -1 leaves the pick open-ended; the hint tells the user to double-click to
         ' stop.
         getCADControl.getPoints(-1, AddressOf UserHasDefinedLine)

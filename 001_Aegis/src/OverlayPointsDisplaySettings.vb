@@ -16,6 +16,15 @@ Public Class OverlayPointsDisplaySettings
     Public Sub New()
 
     End Sub
+    ''' <summary>
+    ''' Settings holding copies of the given centroid settings; a Nothing argument leaves that
+    ''' centroid at its defaults.
+    ''' </summary>
+    Public Sub New(collarCentroid As PointOverlayDisplaySettings, projectedCollarCentroid As PointOverlayDisplaySettings)
+        If collarCentroid IsNot Nothing Then mCollarCentroid.Load(collarCentroid)
+        If projectedCollarCentroid IsNot Nothing Then mProjectedCollarCentroid.Load(projectedCollarCentroid)
+    End Sub
+
 
     ''' <summary>
     ''' Both child settings are ReadOnly, so Load copies into these same instances, and bindings to

@@ -7,7 +7,7 @@ Public Class PlanViewItemDisplaySettingsSection
         End Get
     End Property
 
-    Private gridSettings As AxesDisplaySettingsSection
+    Private gridSettings As AxisDisplaySettingsSection
     Private displaySettings As PlanViewItemDisplaySettings
 
     Private Sub BindPage()

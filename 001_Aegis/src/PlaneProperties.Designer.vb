@@ -257,7 +257,7 @@ Partial Class PlaneProperties
         ' 
         ReflectionImage1.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
         ReflectionImage1.BackgroundStyle.TextAlignment = DevComponents.DotNetBar.eStyleTextAlignment.Center
-        ReflectionImage1.Image = My.Resources.RIBMResource.plane_32x32
+        ReflectionImage1.Image = My.Resources.plane_32x32
         resources.ApplyResources(ReflectionImage1, "ReflectionImage1")
         ReflectionImage1.Name = "ReflectionImage1"
         ' 

@@ -7,6 +7,10 @@ Public Class PolylineProjectionRenderer
 
     Private _ProjectionPolyline As UUBase.Common.Math.Geometry.Polyline
 
+    Public Sub New(projection_polyline As UUBase.Common.Math.Geometry.Polyline)
+        _ProjectionPolyline = projection_polyline
+    End Sub
+
 #End Region
 
 #Region " DisplayStyle "

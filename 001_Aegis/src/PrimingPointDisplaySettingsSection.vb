@@ -2,13 +2,20 @@ Public Class PrimingPointDisplaySettingsSection
 
     Dim aliasSettings As RingViewPrimingPointDisplaySettings
 
+    Public Sub New(global_settings As GlobalSettings, settings As RingViewPrimingPointDisplaySettings)
+        MyBase.New(global_settings, settings)
+        aliasSettings = settings
+        Bind()
+        AddHandler aliasSettings.PropertyChanged, AddressOf ProjectSetttingChanged
+    End Sub
+
     Private Sub Bind()
         ' Clearing first lets Bind run again without binding SelectedColor twice, which Windows
         ' Forms rejects.
         Me.btn_color_default.DataBindings.Clear()
         ' OnPropertyChanged writes to the settings as soon as the control changes, not on
         ' validation.
-        Me.btn_color_default.DataBindings.Add(New Binding("SelectedColor", aliasSettings, "ColorDefault", True, DataSourceUpdateMode.OnPropertyChanged))
+        Me.btn_color_default.DataBindings.Add(New Binding("SelectedColor", aliasSettings, "DefaultColor", True, DataSourceUpdateMode.OnPropertyChanged))
         Me.dui_primer_scale.DataBindings.Clear()
         Me.dui_primer_scale.DataBindings.Add(New Binding("Value", aliasSettings, "PrimerScale", True, DataSourceUpdateMode.OnPropertyChanged))
 

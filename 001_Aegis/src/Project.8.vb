@@ -49,10 +49,6 @@ Partial Public Class Project
 	Public Sub WriteToStream(outputStream As Stream, saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
 		Dim bw As BinaryWriter
 
-		' When this check is true the method returns before writing anything, leaving the
-		' stream empty.
-		If k.agb.awqb(12956) Then Return
-
 		awkw()
 		bw = New BinaryWriter(outputStream)
 		Dim versionToWriteInteger As Integer
@@ -450,9 +446,6 @@ finish:
 	End Sub
 
 	Public Sub CleanForOlderVersion(version As calmeZo.Aegis.Base.Version)
-		' When this check is false, nothing is cleaned.
-		If Not k.agb.awqb(12960) Then Return
-
 		' Releases 77 and later keep slot deck blast ids unchanged.
 		If CInt(version) >= 77 Then Return
 

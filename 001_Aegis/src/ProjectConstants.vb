@@ -161,6 +161,15 @@ Public NotInheritable Class ProjectConstants
         End Get
     End Property
 
+    ''' <summary>Exception files: those the program keeps of the exceptions it met, and those saved from the exception window.</summary>
+    Public Const ExceptionFileExtension As String = ".dat"
+
+    Public Shared ReadOnly Property DefaultExceptionFolderPath As String
+        Get
+            Return Path.Combine(RoamingCalmeZoAegisFolderPath, "Exceptions")
+        End Get
+    End Property
+
     Public Shared ReadOnly Property LocalUserSettingsFile As String
         Get
             Return Path.Combine(RoamingCalmeZoAegisFolderPath, "UserSettings.ars")
@@ -196,5 +205,120 @@ Public NotInheritable Class ProjectConstants
             Return Path.Combine(RoamingCalmeZoAegisFolderPath, "LicenseSettings")
         End Get
     End Property
+
+    ' What the database window reads and writes (issue 32): angular convention files, their
+    ' folder under the data root, and the module a command asks the licence for.
+
+    Public Const ConverterFileExtension As String = ".aegisconverter"
+
+    Public Enum Paths
+        Converters
+    End Enum
+
+    Public Shared Function RetrievePath(rootFolder As String, folder As Paths) As String
+        Return Path.Combine(rootFolder, folder.ToString())
+    End Function
+
+    Public Enum ModuleIds
+        AEGIS_DBADMIN
+    End Enum
+
+    ' Licensing: the support bundle of the licensing logs, the dongle licence request and its key.
+    Public Const InformationEmailAddress As String = "info@calmezo.com"
+    Public Const DateFormatNoSpaces As String = "yyyyMMdd"
+    Public Const FolderNamesSupport As String = "Support"
+    ''' <summary>The ending of the log files the file sink writes.</summary>
+    Public Const DbNametext As String = ".log"
+    Public Const ZipFileLogsTemplate As String = "Aegis_Logs_{0}.zip"
+    Public Const EmailServerLogSubject As String = "Aegis licensing logs"
+    Public Const EmailServerLogBody As String = "The licensing server's logs and the Aegis logs of the last days are attached."
+    ''' <summary>The clipboard format of text put there as a .NET string.</summary>
+    Public Const UnicodeString As String = "System.String"
+    ''' <summary>The embedded resource holding the key that signs dongle licences; it is not part of this build.</summary>
+    Public Const DatabaseZipPasswordFilename As String = "Aegis.DongleLicenseKey.zip"
+
+    ' Import and export (issue 35): the file kinds the mesh, string, point and surveyed-hole screens
+    ' read and write, and the folders their options and models are kept in.
+
+    Public Const Mesh_DatamineFileExtension As String = ".dm"
+    Public Const Mesh_DXFFileExtension As String = ".dxf"
+    Public Const Mesh_WaveObjectFileExtension As String = ".obj"
+    Public Const Mesh_STLFileExtension As String = ".stl"
+    Public Const Mesh_CSVFileExtension As String = ".csv"
+    Public Const Surpac_STRFileExtension As String = ".str"
+    Public Const DelimitedFileExtension As String = ".csv"
+    ''' <summary>A Datamine wireframe is a pair of files: its points ("...pt.dm") and its triangles ("...tr.dm").</summary>
+    Public Const Mesh_DatamineFileSuffix As String = "pt.dm"
+    Public Const Mesh_DatamineTriangleFileSuffix As String = "tr.dm"
+    Public Const Mesh_DatamineFileNamePattern As String = "pt\.dm$"
+    Public Const Mesh_DatamineTriangleFilePattern As String = "tr\.dm$"
+    ''' <summary>The tab-delimited coordinate list of lines: a header, then line id, point index, x, y, z.</summary>
+    Public Const Mesh_LineExtension As String = ".txt"
+    Public Const Mesh_LineHeader As String = "ID" & vbTab & "INDEX" & vbTab & "X" & vbTab & "Y" & vbTab & "Z"
+    Public Const Mesh_LineFormat As String = "{0}" & vbTab & "{1}" & vbTab & "{2}" & vbTab & "{3}" & vbTab & "{4}"
+    Public Const Aegis_SurveyHolesFileEntenstion As String = ".aegissurvey"
+    Public Const Iredes_SurveyHolesFileEntenstion As String = ".xml"
+    Public Const Csv_SurveyHolesFileEntenstion As String = ".csv"
+
+    ''' <summary>The mesh files the import screen takes (a new list at each call: callers may change it).</summary>
+    Public Shared ReadOnly Property Mesh_ValidMeshExtensions As List(Of String)
+        Get
+            Return New List(Of String) From {Mesh_DatamineFileExtension, Mesh_DXFFileExtension, Mesh_WaveObjectFileExtension, Mesh_STLFileExtension}
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property Mesh_ValidMeshImportExtensionsFileDialogString As String
+        Get
+            Return String.Format("Mesh files (*{0};*{1};*{2};*{3})|*{0};*{1};*{2};*{3}|Datamine (*{0})|*{0}|DXF (*{1})|*{1}|Wavefront OBJ (*{2})|*{2}|STL (*{3})|*{3}",
+                                 Mesh_DatamineFileExtension, Mesh_DXFFileExtension, Mesh_WaveObjectFileExtension, Mesh_STLFileExtension)
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property Mesh_ValidMeshExportExtensionsFileDialogString As String
+        Get
+            Return String.Format("Datamine (*{0})|*{0}|DXF (*{1})|*{1}", Mesh_DatamineFileExtension, Mesh_DXFFileExtension)
+        End Get
+    End Property
+
+    ''' <summary>The export file kinds a survey-data export offers.</summary>
+    <Flags>
+    Public Enum SupportedExtensions
+        None = 0
+        Datamine = 1
+        Surpac = 2
+        DXF = 4
+        CSV = 8
+    End Enum
+
+    ''' <summary>A save-dialog filter with one entry a file kind, in the order of the enumeration.</summary>
+    Public Shared Function ConstructExtensionFilter(extensions As SupportedExtensions) As String
+        Dim filters As New List(Of String)
+        If extensions.HasFlag(SupportedExtensions.Datamine) Then filters.Add(String.Format("Datamine (*{0})|*{0}", Mesh_DatamineFileExtension))
+        If extensions.HasFlag(SupportedExtensions.Surpac) Then filters.Add(String.Format("Surpac String (*{0})|*{0}", Surpac_STRFileExtension))
+        If extensions.HasFlag(SupportedExtensions.DXF) Then filters.Add(String.Format("DXF (*{0})|*{0}", Mesh_DXFFileExtension))
+        If extensions.HasFlag(SupportedExtensions.CSV) Then filters.Add(String.Format("CSV (*{0})|*{0}", DelimitedFileExtension))
+        Return String.Join("|", filters)
+    End Function
+
+    ''' <summary>The user's own settings folder (the Surpac string options the user saved).</summary>
+    Public Shared ReadOnly Property LocalUsersFolder As String
+        Get
+            Return RoamingCalmeZoAegisFolderPath
+        End Get
+    End Property
+
+    ''' <summary>The settings kept in the data root and shared by its users.</summary>
+    Public Shared ReadOnly Property DefaultSettingsFolderPath As String
+        Get
+            Return Path.Combine(DefaultRootFolder, "Settings")
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property DefaultAttenuationFolderPath As String
+        Get
+            Return Path.Combine(DefaultRootFolder, "Attenuation")
+        End Get
+    End Property
+
 
 End Class

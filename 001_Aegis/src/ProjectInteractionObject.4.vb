@@ -2,7 +2,6 @@ Option Explicit On
 Option Infer Off
 Imports System.Drawing
 Imports System.Web
-Imports Aegis.MultiDelayPropertyChangedEventArgs
 Imports Aegis.Prompts
 Imports Ionic.Zip
 Imports calmeZo.Drawing
@@ -11,36 +10,28 @@ Partial Public Class ProjectInteractionObject
 #Region "Special event for AutoLay connectors"
 
     ''' <summary>
-    ''' Reloaded and Removed carry only the slot and no change details, so handlers must read the
-    ''' slot's current state themselves.
+    ''' Reloaded and Removed carry only the slot (as the sender) and no change details, so
+    ''' handlers must read the slot's current state themselves.
     ''' </summary>
-    Public Event ActiveRingEntitySlotReloaded(ByVal slot As Slot)
-    Public Event ActiveRingEntitySlotRemoved(ByVal slot As Slot)
+    Public Event ActiveRingEntitySlotReloaded As ActiveRingEntitySlotReloadedEventHandler
+    Public Event ActiveRingEntitySlotRemoved As ActiveRingEntitySlotRemovedEventHandler
 
     ''' <summary>
-    ''' The holes list is passed beside its slot. Renaming this event or changing its parameters
-    ''' breaks every Handles clause and AddHandler bound to it.
+    ''' The slot of the active ring whose holes were updated, as the sender.
     ''' </summary>
-    Public Event ActiveRingentitySlotHolesUpdated(ByVal mdePropChanged As MultiDelayPropertyChangedEventArgs,
-                                                  ByVal slot As Slot, ByVal holes As List(Of Hole))
+    Public Event ActiveRingentitySlotHolesUpdated As ActiveRingentitySlotHolesUpdatedEventHandler
 
-    Public Event PropertyChangedInsideBlastInActiveScenario(ByVal mdePropChanged As MultiDelayPropertyChangedEventArgs,
-                                                   ByVal blast As Blast)
-    Public Event PropertyChangedInsideChargeInActiveHole(ByVal mdePropChanged As MultiDelayPropertyChangedEventArgs,
-                                                         ByVal charge As Charge)
-    Public Event PropertyChangedInsideChargeInActiveRing(ByVal mdePropChanged As MultiDelayPropertyChangedEventArgs,
-                                                         ByVal charge As Charge)
-    Public Event PropertyChangedInsidePrimingPointInActiveRing(ByVal mdePropChanged As MultiDelayPropertyChangedEventArgs,
-                                                           ByVal pp As DupontPrime)
-    Public Event PropertyChangedInsideSlotInActiveRing(ByVal mdePropChanged As MultiDelayPropertyChangedEventArgs,
-                                                       ByVal slot As Slot)
-    Public Event PropertyChangedInsideChargeInActiveRingsSlot(ByVal mdePropChanged As MultiDelayPropertyChangedEventArgs,
-                                                              ByVal charge As Charge)
+    Public Event PropertyChangedInsideBlastInActiveScenario As PropertyChangedInsideBlastInActiveScenarioEventHandler
+    Public Event PropertyChangedInsideChargeInActiveHole As PropertyChangedInsideChargeInActiveHoleEventHandler
+    Public Event PropertyChangedInsideChargeInActiveRing As PropertyChangedInsideChargeInActiveRingEventHandler
+    Public Event PropertyChangedInsidePrimingPointInActiveRing As PropertyChangedInsidePrimingPointInActiveRingEventHandler
+    Public Event PropertyChangedInsideSlotInActiveRing As PropertyChangedInsideSlotInActiveRingEventHandler
+    Public Event PropertyChangedInsideChargeInActiveRingsSlot As PropertyChangedInsideChargeInActiveRingsSlotEventHandler
 
     ''' <summary>
     ''' In VB, raising any of these events with no handler attached does nothing.
     ''' </summary>
-    Public Event ActiveProject_DisplaySettingsPropertyChanged(ByVal mdePropChanged As MultiDelayPropertyChangedEventArgs)
+    Public Event ActiveProject_DisplaySettingsPropertyChanged As ActiveProject_DisplaySettingsPropertyChangedEventHandler
 
 #End Region 'Special event for AutoLay connectors
 

@@ -3,86 +3,78 @@ Imports UUBase.Common.Core
 
 Partial Public Class ProjectInteractionObject
 
-    Private ascz As GlobalSettings
 
-    Private asdg As Slot
     Public Property ActiveSlot As Slot
         Get
-            Return asdg
+            Return _activeSlot
         End Get
         Set(value As Slot)
             ' Comparison is by reference, so assigning the slot that is already active does
             ' nothing and raises no event.
-            If Not asdg Is value Then
-                asdg = value
+            If Not _activeSlot Is value Then
+                _activeSlot = value
                 ' A slot from another ring is still stored, but a warning is logged and neither
                 ' SlotSelected nor ActiveSlotChanged is updated.
-                If Not asdg Is Nothing AndAlso Not ActiveRingEntity.Ring Is asdg.Ring Then
-                    asdj().Warning(k.agb.awqd(67692))
+                If Not _activeSlot Is Nothing AndAlso (ActiveRingEntity Is Nothing OrElse Not ActiveRingEntity.Ring Is _activeSlot.Ring) Then
+                    Logger.Warning("The slot {SlotIndex} is not in the active ring: it is active, but the ring does not mark a slot as selected.", _activeSlot.Index)
                     Exit Property
                 End If
-                If ActiveRingEntity IsNot Nothing Then ActiveRingEntity.SlotSelected = asdg IsNot Nothing
+                If ActiveRingEntity IsNot Nothing Then ActiveRingEntity.SlotSelected = _activeSlot IsNot Nothing
 
                 RaiseEvent ActiveSlotChanged(Me)
             End If
         End Set
     End Property
 
-    Private asdh As Charge
     ''' <summary>
     ''' update_ring is False when the change comes from a priming point, so the ring's
     ''' SelectedCharge is left alone.
     ''' </summary>
     Public Property ActiveCharge(Optional update_ring As Boolean = True) As Charge
         Get
-            Return asdh
+            Return _activeCharge
         End Get
         Set(value As Charge)
-            If k.agb.awqb(10920) Then
-                If Not asdh Is value Then
-                    ' The handler is moved from the old charge to the new one, so only the active
-                    ' charge forwards PropertyChanged.
-                    If Not asdh Is Nothing Then
-                        RemoveHandler asdh.PropertyChanged, AddressOf asdk
-                    End If
-                    asdh = value
-                    If Not asdh Is Nothing Then
-                        AddHandler asdh.PropertyChanged, AddressOf asdk
-                    End If
-                    ' The SelectedCharge check stops the ring's notification from coming back here
-                    ' as a second assignment.
-                    If update_ring AndAlso ActiveRingEntity IsNot Nothing AndAlso ActiveRingEntity.SelectedCharge IsNot asdh Then
-                        ActiveRingEntity.SelectedCharge = asdh
-                    End If
-
-                    Dim newSource As Hole = Nothing
-                    If asdh IsNot Nothing AndAlso asdh.Hole IsNot Nothing Then newSource = asdh.Hole
-                    ' Passing False hands the charge's hole on without pushing it back to the
-                    ' ring; a charge with no hole clears ActiveHole.
-                    ActiveHole(False) = newSource
-
-                    RaiseEvent ActiveChargeChanged(Me)
+            If Not _activeCharge Is value Then
+                ' The handler is moved from the old charge to the new one, so only the active
+                ' charge forwards PropertyChanged.
+                If Not _activeCharge Is Nothing Then
+                    RemoveHandler _activeCharge.PropertyChanged, AddressOf ActiveCharge_PropertyChanged
                 End If
+                _activeCharge = value
+                If Not _activeCharge Is Nothing Then
+                    AddHandler _activeCharge.PropertyChanged, AddressOf ActiveCharge_PropertyChanged
+                End If
+                ' The SelectedCharge check stops the ring's notification from coming back here
+                ' as a second assignment.
+                If update_ring AndAlso ActiveRingEntity IsNot Nothing AndAlso ActiveRingEntity.SelectedCharge IsNot _activeCharge Then
+                    ActiveRingEntity.SelectedCharge = _activeCharge
+                End If
+
+                Dim newSource As Hole = Nothing
+                If _activeCharge IsNot Nothing AndAlso _activeCharge.Hole IsNot Nothing Then newSource = _activeCharge.Hole
+                ' Passing False hands the charge's hole on without pushing it back to the
+                ' ring; a charge with no hole clears ActiveHole.
+                ActiveHole(False) = newSource
+
+                RaiseEvent ActiveChargeChanged(Me)
             End If
         End Set
     End Property
 
-    Private asdi As PrimingPoint
     Public Property ActivePrimingPoint As PrimingPoint
         Get
-            Return asdi
+            Return _activePrimingPoint
         End Get
         Set(value As PrimingPoint)
-            ' Unlike ActiveCharge, this setter exits when the check is true.
-            If k.agb.awqb(10924) Then Exit Property
-            If Not asdi Is value Then
-                If Not asdi Is Nothing Then RemoveHandler asdi.PropertyChanged, AddressOf asdl
-                asdi = value
-                If Not asdi Is Nothing Then AddHandler asdi.PropertyChanged, AddressOf asdl
-                If Not ActiveRingEntity Is Nothing AndAlso Not ActiveRingEntity.SelectedPrimer Is asdi Then ActiveRingEntity.SelectedPrimer = asdi
+            If Not _activePrimingPoint Is value Then
+                If Not _activePrimingPoint Is Nothing Then RemoveHandler _activePrimingPoint.PropertyChanged, AddressOf ActivePrimingPoint_PropertyChanged
+                _activePrimingPoint = value
+                If Not _activePrimingPoint Is Nothing Then AddHandler _activePrimingPoint.PropertyChanged, AddressOf ActivePrimingPoint_PropertyChanged
+                If Not ActiveRingEntity Is Nothing AndAlso Not ActiveRingEntity.SelectedPrimer Is _activePrimingPoint Then ActiveRingEntity.SelectedPrimer = _activePrimingPoint
 
                 Dim newCharge As UUBase.Common.Core.Charge = Nothing
-                If Not asdi Is Nothing AndAlso Not asdi.Charge Is Nothing Then newCharge = asdi.Charge
+                If Not _activePrimingPoint Is Nothing AndAlso Not _activePrimingPoint.Charge Is Nothing Then newCharge = _activePrimingPoint.Charge
 
                 ' Order of the cascade: priming point, then its charge, then that charge's hole;
                 ' each step raises its own event.
@@ -95,31 +87,31 @@ Partial Public Class ProjectInteractionObject
 
     Public ReadOnly Property ActiveRingsetDisplaySettings As RingSetDisplaySettings
         Get
-            If ascz IsNot Nothing Then
+            If _globalSettings IsNot Nothing Then
                 ' Read through the global settings' interaction object, not this instance; any
                 ' missing link gives Nothing.
-                If ascz.InteractionObject Is Nothing OrElse ascz.InteractionObject.ActiveStope Is Nothing Then Return Nothing
-                Return ascz.InteractionObject.ActiveStope.DisplaySettings
+                If _globalSettings.InteractionObject Is Nothing OrElse _globalSettings.InteractionObject.ActiveStope Is Nothing Then Return Nothing
+                Return _globalSettings.InteractionObject.ActiveStope.DisplaySettings
             End If
             Return Nothing
         End Get
     End Property
 
-    Private Sub asdk(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
+    Private Sub ActiveCharge_PropertyChanged(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
         RaiseEvent PropertyChangedInActiveCharge(sender, e)
     End Sub
 
-    Private Sub asdl(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
+    Private Sub ActivePrimingPoint_PropertyChanged(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
         RaiseEvent PropertyChangedInActivePrimingPoint(sender, e)
     End Sub
 
-    Private Sub asdm(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
+    Private Sub GlobalSettings_PropertyChanged(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
         If e.PropertyName = "ActiveProject" Then
-            ActiveProject = ascz.ActiveProject
+            ActiveProject = _globalSettings.ActiveProject
         End If
     End Sub
 
-    Private Sub asdn(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
+    Private Sub ProjectChild_PropertyChanged(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
         If e.PropertyName = "ActiveScenario" Then
             ActiveScenario = ActiveProject.ActiveScenario
         End If
@@ -127,13 +119,13 @@ Partial Public Class ProjectInteractionObject
         RaiseEvent ProjectPropertyChanged(sender, e)
     End Sub
 
-    Private Sub asdo(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
+    Private Sub ActiveScenario_PropertyChanged(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
         If e.PropertyName = "ActiveRingSet" Then
             ActiveStope = ActiveScenario.ActiveRingSet
         End If
     End Sub
 
-    Private Sub asdp(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
+    Private Sub ActiveStope_PropertyChanged(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
         If e.PropertyName = "SelectedRing" Then
             ActiveRingEntity = ActiveStope.SelectedRing
         End If
@@ -141,94 +133,93 @@ Partial Public Class ProjectInteractionObject
         RaiseEvent PropertyChangedInActiveStope(sender, e)
     End Sub
 
-    Private Sub asdq(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
-        If k.agb.awqb(10928) Then
-            Select Case e.PropertyName
-                Case "SelectedHole"
-                    ActiveHole(True) = ActiveRingEntity.SelectedHole
-                    ' A hole and a slot are never selected together: choosing a hole clears the
-                    ' slot.
-                    If ActiveHole(True) Is Nothing = False Then ActiveSlot = Nothing
-                Case "SelectedCharge"
-                    ActiveCharge(True) = ActiveRingEntity.SelectedCharge
-                Case "SelectedPrimer"
-                    ActivePrimingPoint = ActiveRingEntity.SelectedPrimer
-                Case "SlotSelected"
-                    ' SlotSelected is a flag; the slot itself always comes from the active ring.
-                    ActiveSlot = If(ActiveRingEntity.SlotSelected, ActiveRingEntity.Ring.Slot, Nothing)
-                    ' Choosing a slot clears the hole, mirroring the SelectedHole case.
-                    If ActiveSlot Is Nothing = False Then ActiveHole(True) = Nothing
-                Case "SelectedAzimuts"
-                    aseq()
-            End Select
+    Private Sub ActiveRingEntity_PropertyChanged(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
+        Select Case e.PropertyName
+            Case "SelectedHole"
+                ActiveHole(True) = ActiveRingEntity.SelectedHole
+                ' A hole and a slot are never selected together: choosing a hole clears the
+                ' slot.
+                If ActiveHole(True) Is Nothing = False Then ActiveSlot = Nothing
+            Case "SelectedCharge"
+                ActiveCharge(True) = ActiveRingEntity.SelectedCharge
+            Case "SelectedPrimer"
+                ActivePrimingPoint = ActiveRingEntity.SelectedPrimer
+            Case "SlotSelected"
+                ' SlotSelected is a flag; the slot itself always comes from the active ring.
+                ActiveSlot = If(ActiveRingEntity.SlotSelected, ActiveRingEntity.Ring.Slot, Nothing)
+                ' Choosing a slot clears the hole, mirroring the SelectedHole case.
+                If ActiveSlot Is Nothing = False Then ActiveHole(True) = Nothing
+            Case "SelectedAzimuts"
+                ' Nothing to follow here: the selected azimuths reach listeners through
+                ' ActiveRingEntityPropertyChanged below.
+        End Select
 
-            RaiseEvent ActiveRingEntityPropertyChanged(sender, e)
-        End If
+        RaiseEvent ActiveRingEntityPropertyChanged(sender, e)
     End Sub
 
-    Private Sub asdr(ByVal sender As Object, ByVal e As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of RingEntity).ElementPropertyChangedEventArgs)
+    Private Sub ActiveRingSetRingEntitiesElement_PropertyChanged(ByVal sender As Object, ByVal e As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of RingEntity).ElementPropertyChangedEventArgs)
         ' The changed element is passed as the sender instead of the collection.
         RaiseEvent ActiveStopesRingPropertyChanged(e.Element, e)
     End Sub
 
-    Private Sub asds(ByVal sender As Object, ByVal e As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of Hole).ElementPropertyChangedEventArgs)
+    Private Sub ActiveRingHoles_ElementPropertyChanged(ByVal sender As Object, ByVal e As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of Hole).ElementPropertyChangedEventArgs)
         RaiseEvent HoleInActiveRingPropertyChanged(e.Element, e)
     End Sub
 
-    Private Sub asdt(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
+    Private Sub ActiveStopeDrill_PropertyChanged(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
         RaiseEvent DrillPropertyChanged(sender, e)
     End Sub
 
-    Private Sub asdu(ByVal sender As Object, ByVal e As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of Blast).ElementPropertyChangedEventArgs)
+    Private Sub ActiveScenarioBlastsElement_PropertyChanged(ByVal sender As Object, ByVal e As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of Blast).ElementPropertyChangedEventArgs)
         RaiseEvent PropertyChangedInsideBlastInActiveScenario(sender, e)
     End Sub
 
-    Private Sub asdv(ByVal sender As Object, ByVal e As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of Charge).ElementPropertyChangedEventArgs)
+    Private Sub ActiveHoleCharges_ElementPropertyChanged(ByVal sender As Object, ByVal e As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of Charge).ElementPropertyChangedEventArgs)
         RaiseEvent PropertyChangedInsideChargeInActiveHole(sender, e)
     End Sub
 
-    Private Sub asdw(ByVal sender As Object, ByVal e As Specialized.NotifyCollectionChangedEventArgs)
+    Private Sub ActiveScenarioBlasts_CollectionChanged(ByVal sender As Object, ByVal e As Specialized.NotifyCollectionChangedEventArgs)
         RaiseEvent ActiveScenariosBlastCollectionChanged(sender, e)
     End Sub
 
-    Private Sub asdx(ByVal sender As Object, ByVal e As Specialized.NotifyCollectionChangedEventArgs)
+    Private Sub ActiveScenarioRingSets_CollectionChanged(ByVal sender As Object, ByVal e As Specialized.NotifyCollectionChangedEventArgs)
         RaiseEvent ActiveScenariosRingsetCollectionChanged(sender, e)
     End Sub
 
-    Private Sub asdy(ByVal sender As Object, ByVal e As Specialized.NotifyCollectionChangedEventArgs)
+    Private Sub ActiveRingSetRingEntities_CollectionChanged(ByVal sender As Object, ByVal e As Specialized.NotifyCollectionChangedEventArgs)
         RaiseEvent ActiveRingsetsRingCollectionChanged(sender, e)
     End Sub
 
-    Private Sub asdz(ByVal sender As Object, ByVal e As Specialized.NotifyCollectionChangedEventArgs)
+    Private Sub ActiveRingHoles_CollectionChanged(ByVal sender As Object, ByVal e As Specialized.NotifyCollectionChangedEventArgs)
         RaiseEvent ActiveRingEntityHoleCollectionChanged(sender, e)
     End Sub
 
-    Private Sub asea(ByVal sender As Object, ByVal e As Specialized.NotifyCollectionChangedEventArgs)
+    Private Sub ActiveRingHoles_ChargeCollectionChanged(ByVal sender As Object, ByVal e As Specialized.NotifyCollectionChangedEventArgs)
         RaiseEvent ActiveRingEntityChargeCollectionChanged(sender, e)
     End Sub
 
-    Private Sub aseb(ByVal sender As Object, ByVal e As Specialized.NotifyCollectionChangedEventArgs)
+    Private Sub ActiveRingHoles_PrimingPointsCollectionChanged(ByVal sender As Object, ByVal e As Specialized.NotifyCollectionChangedEventArgs)
         ' Listeners miss these changes while the suppression flag is set.
         If EventsToSuppress.HasFlag(SupppresionEventType.PrimingPointCollectionChanged) Then Exit Sub
         RaiseEvent ActiveRingEntityPrimingPointCollectionChanged(sender, e)
     End Sub
 
-    Private Sub asec(ByVal sender As Object, ByVal e As Specialized.NotifyCollectionChangedEventArgs)
+    Private Sub ActiveSlot_SlotDeckCollectionChanged(ByVal sender As Object, ByVal e As Specialized.NotifyCollectionChangedEventArgs)
         RaiseEvent ActiveRingEntitySlotDeckCollectionChanged(sender, e)
     End Sub
 
-    Private Sub ased(ByVal sender As Object)
+    Private Sub ActiveSlot_SlotReloaded(ByVal sender As Object)
         RaiseEvent ActiveRingEntitySlotReloaded(sender)
     End Sub
-    Private Sub asee(ByVal sender As Object)
-        ' A reload is handled here by calling aser(False) rather than raising an event.
-        aser(False)
+    Private Sub ActiveRing_SlotChanging(ByVal sender As Object)
+        ' A reload is handled here by calling SetActiveSlotHandlers(False) rather than raising an event.
+        SetActiveSlotHandlers(False)
     End Sub
-    Private Sub asef(ByVal sender As Object)
+    Private Sub ActiveRing_SlotRemoved(ByVal sender As Object)
         RaiseEvent ActiveRingEntitySlotRemoved(sender)
     End Sub
 
-    Private Sub aseg(ByVal sender As Object)
+    Private Sub ActiveSlot_SlotHolesUpdated(ByVal sender As Object)
         RaiseEvent ActiveRingentitySlotHolesUpdated(sender)
     End Sub
 

@@ -112,6 +112,7 @@ Partial Public Class ProjectInteractionObject
 
         If attach Then
             AddHandler _activeRing.Slot.SlotReloaded, AddressOf ActiveSlot_SlotReloaded
+            AddHandler _activeRing.Slot.SlotHolesUpdated, AddressOf ActiveSlot_SlotHolesUpdated
             AddHandler _activeRing.Slot.SlotDeckCollectionChanged, AddressOf ActiveSlot_SlotDeckCollectionChanged
             ' The slot's priming-point events go to the same handlers as the ring's. The
             ' suppression flag therefore covers them too, and listeners can tell the two
@@ -124,6 +125,7 @@ Partial Public Class ProjectInteractionObject
             AddHandler _activeRing.Slot.Holes.ChargePropertyChanged, AddressOf ActiveSlotHoles_ChargePropertyChanged
         Else
             RemoveHandler _activeRing.Slot.SlotReloaded, AddressOf ActiveSlot_SlotReloaded
+            RemoveHandler _activeRing.Slot.SlotHolesUpdated, AddressOf ActiveSlot_SlotHolesUpdated
             RemoveHandler _activeRing.Slot.SlotDeckCollectionChanged, AddressOf ActiveSlot_SlotDeckCollectionChanged
             RemoveHandler _activeRing.Slot.Holes.PrimingPointPropertyChanged, AddressOf ActiveRingHoles_PrimingPointPropertyChanged
             RemoveHandler _activeRing.Slot.Holes.PrimingPointsCollectionChanged, AddressOf ActiveRingHoles_PrimingPointsCollectionChanged

@@ -4,6 +4,18 @@ Imports calmeZo.Utilities.Logging
 
 Partial Public Class ProjectInteractionObject
 
+    ''' <summary>
+    ''' The interaction object of the given global settings: it follows their active project
+    ''' (and, down from it, the project's active scenario, ring set, ring, hole, charge and
+    ''' priming point) and raises its events for changes in them.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        _globalSettings = globalSettings
+        If _globalSettings Is Nothing Then Return
+        AddHandler _globalSettings.PropertyChanged, AddressOf GlobalSettings_PropertyChanged
+        ActiveProject = _globalSettings.ActiveProject
+    End Sub
+
     Private _globalSettings As GlobalSettings
     Private _activeProject As Project
     Private _activeScenario As Scenario

@@ -98,14 +98,14 @@ Partial Class ProjectReportsManager
         '
         resources.ApplyResources(Me.btn_select_all, "btn_select_all")
         Me.btn_select_all.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.btn_select_all.Image = Global.Aegis.My.Resources.Images.select_all_16x16
+        Me.btn_select_all.Image = Global.Aegis.My.Resources.Resources.select_all_16x16
         Me.btn_select_all.Name = "btn_select_all"
         '
         'btn_deselect_all
         '
         resources.ApplyResources(Me.btn_deselect_all, "btn_deselect_all")
         Me.btn_deselect_all.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.btn_deselect_all.Image = Global.Aegis.My.Resources.Images.select_none_16x16
+        Me.btn_deselect_all.Image = Global.Aegis.My.Resources.Resources.select_none_16x16
         Me.btn_deselect_all.Name = "btn_deselect_all"
         '
         'btn_delete
@@ -113,14 +113,14 @@ Partial Class ProjectReportsManager
         resources.ApplyResources(Me.btn_delete, "btn_delete")
         Me.btn_delete.BeginGroup = True
         Me.btn_delete.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.btn_delete.Image = Global.Aegis.My.Resources.Images.trash_bin_16x16
+        Me.btn_delete.Image = Global.Aegis.My.Resources.Resources.trash_bin_16x16
         Me.btn_delete.Name = "btn_delete"
         '
         'btn_export
         '
         resources.ApplyResources(Me.btn_export, "btn_export")
         Me.btn_export.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.btn_export.Image = Global.Aegis.My.Resources.Images.export_tab_16x16
+        Me.btn_export.Image = Global.Aegis.My.Resources.Resources.export_tab_16x16
         Me.btn_export.Name = "btn_export"
         Me.btn_export.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.btn_recover, Me.btn_export_table, Me.btn_export_hole_table})
         Me.btn_export.Visible = False

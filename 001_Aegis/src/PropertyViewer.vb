@@ -166,7 +166,7 @@ Public Class PropertyViewer
 
             Dim _copySeleCntrM As New ContextMenuItem(ContextMenuBar1, _
                     My.Resources.UI_Strings.str_Copy_Selection)
-            _copySeleCntrM.Image = My.Resources.Global_Icons.clipboard_copy
+            _copySeleCntrM.Image = My.Resources.Resources.clipboard_copy
             AddHandler _copySeleCntrM.Click, AddressOf ContenToClipboard
 
             _cmi.SubItems.AddRange(New BaseItem() {_selAll, _copySeleCntrM})

@@ -78,5 +78,9 @@ Partial Public Class RectangularSelectionOverlay
   Inherits EventArgs
 
   Public Property Rectangle As RectangleF
+
+  Public Sub New(rectangle As RectangleF)
+   Me.Rectangle = rectangle
+  End Sub
  End Class
 End Class

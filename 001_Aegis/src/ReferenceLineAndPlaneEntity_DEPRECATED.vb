@@ -7,6 +7,17 @@ Partial Public Class ReferenceLineAndPlaneEntity_DEPRECATED
 	Inherits CADEntity
 	Implements ICloneable, ICoreEntity
 
+	''' <summary>An entity of the current format version, with no line yet.</summary>
+	Public Sub New()
+		_version = 1
+	End Sub
+
+	''' <summary>An entity read from a stream written by <see cref="writeToStream"/>.</summary>
+	Public Sub New(inputStream As Stream)
+		Me.New()
+		readFromStream(inputStream)
+	End Sub
+
 	Public Const ID_PROPERTY_IDENTIFIER As String = "Id"
 	Private _id As String
 	Public Const LINE_PROPERTY_IDENTIFIER As String = "Line"
@@ -122,7 +133,7 @@ Partial Public Class ReferenceLineAndPlaneEntity_DEPRECATED
 		' Copies by writing to memory at the current version and reading back, so the clone gets
 		' its own line object and its ReferenceLength is rebuilt from that line.
 		Dim stream As New MemoryStream()
-		writeToStream(stream, Global.calmeZo.Aegis.Base.Version.Current)
+		writeToStream(stream, Global.calmeZo.Aegis.Base.Version.MostRecent)
 		stream.Seek(0L, SeekOrigin.Begin)
 		Return New ReferenceLineAndPlaneEntity_DEPRECATED(stream)
 	End Function

@@ -995,7 +995,7 @@ Partial Class ReflectionViewControl
         '
         Me.tab_results.AttachedControl = Me.SuperTabControlPanel1
         Me.tab_results.GlobalItem = False
-        Me.tab_results.Image = My.Resources.Feature_Images.Reflection_20x20
+        Me.tab_results.Image = My.Resources.Resources.Reflection_20x20
         Me.tab_results.Name = "tab_results"
         SuperTabLinearGradientColorTable9.AdaptiveGradient = True
         SuperTabLinearGradientColorTable9.Colors = New System.Drawing.Color() {System.Drawing.Color.White, System.Drawing.Color.Transparent}
@@ -1444,7 +1444,7 @@ Partial Class ReflectionViewControl
         '
         Me.tab_chart_by_variance.AttachedControl = Me.SuperTabControlPanel2
         Me.tab_chart_by_variance.GlobalItem = False
-        Me.tab_chart_by_variance.Image = My.Resources.Feature_Images.Hyperbolic_20x20
+        Me.tab_chart_by_variance.Image = My.Resources.Resources.Hyperbolic_20x20
         Me.tab_chart_by_variance.Name = "tab_chart_by_variance"
         SuperTabLinearGradientColorTable10.AdaptiveGradient = True
         SuperTabLinearGradientColorTable10.Colors = New System.Drawing.Color() {System.Drawing.Color.White, System.Drawing.Color.Transparent}
@@ -1969,7 +1969,7 @@ Partial Class ReflectionViewControl
         Me.dui_ppv_borehole_wall.Name = "dui_ppv_borehole_wall"
         Me.dui_ppv_borehole_wall.NumberOfSignificantDigits = 0
         Me.dui_ppv_borehole_wall.PushButtonEnabled = True
-        Me.dui_ppv_borehole_wall.PushButtonImage = My.Resources.Feature_Images.edit_input_box_16x16
+        Me.dui_ppv_borehole_wall.PushButtonImage = My.Resources.Resources.edit_input_box_16x16
         Me.dui_ppv_borehole_wall.ShowRequiredInputHighlight = True
         Me.dui_ppv_borehole_wall.ShowTrailingZeros = False
         Me.dui_ppv_borehole_wall.TabStop = False
@@ -1999,7 +1999,7 @@ Partial Class ReflectionViewControl
         Me.dui_stress_at_borehole_wall.Name = "dui_stress_at_borehole_wall"
         Me.dui_stress_at_borehole_wall.NumberOfSignificantDigits = 0
         Me.dui_stress_at_borehole_wall.PushButtonEnabled = True
-        Me.dui_stress_at_borehole_wall.PushButtonImage = My.Resources.Feature_Images.edit_input_box_16x16
+        Me.dui_stress_at_borehole_wall.PushButtonImage = My.Resources.Resources.edit_input_box_16x16
         Me.dui_stress_at_borehole_wall.ShowRequiredInputHighlight = True
         Me.dui_stress_at_borehole_wall.ShowTrailingZeros = False
         Me.dui_stress_at_borehole_wall.TabStop = False
@@ -2046,7 +2046,7 @@ Partial Class ReflectionViewControl
         resources.ApplyResources(Me.dui_attenuation_slope, "dui_attenuation_slope")
         Me.dui_attenuation_slope.Name = "dui_attenuation_slope"
         Me.dui_attenuation_slope.NumberOfSignificantDigits = 3
-        Me.dui_attenuation_slope.PushButtonImage = My.Resources.Feature_Images.edit_input_box_16x16
+        Me.dui_attenuation_slope.PushButtonImage = My.Resources.Resources.edit_input_box_16x16
         Me.dui_attenuation_slope.ShowRequiredInputHighlight = True
         Me.dui_attenuation_slope.TabStop = False
         Me.dui_attenuation_slope.WidthOfUnitSelector = 56
@@ -2471,7 +2471,7 @@ Partial Class ReflectionViewControl
         Me.dui_mid_range_diameter.Name = "dui_mid_range_diameter"
         Me.dui_mid_range_diameter.NumberOfSignificantDigits = 0
         Me.dui_mid_range_diameter.PushButtonEnabled = True
-        Me.dui_mid_range_diameter.PushButtonImage = My.Resources.Feature_Images.edit_input_box_16x16
+        Me.dui_mid_range_diameter.PushButtonImage = My.Resources.Resources.edit_input_box_16x16
         Me.dui_mid_range_diameter.ShowRequiredInputHighlight = True
         Me.dui_mid_range_diameter.TabStop = False
         Me.dui_mid_range_diameter.WidthOfUnitSelector = 56

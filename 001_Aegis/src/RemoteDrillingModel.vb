@@ -16,6 +16,11 @@ Public Class RemoteDrillingModel
         ''' The mesh the boundary was computed from
         ''' </summary>
         Public Property AssociatedMesh As AegisMesh
+
+        Public Sub New(polygon As ComplexPolygonF, associated_mesh As AegisMesh)
+            Me.Polygon = polygon
+            Me.AssociatedMesh = associated_mesh
+        End Sub
     End Class
     Private _ringbase As RingEntity
     Private _aegisMeshes As AegisMeshList

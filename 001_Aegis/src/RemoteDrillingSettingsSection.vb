@@ -6,7 +6,7 @@ Imports System.Drawing, System.ComponentModel, System.Collections.ObjectModel
 Public Class RemoteDrillingSettingsSection
     Inherits Aegis.AbstractTreeBasedOptionsSection
 
-    Private axesSettings As AxesDisplaySettingsSection
+    Private axesSettings As AxisDisplaySettingsSection
     Private primingPointSettings As PrimingPointDisplaySettingsSection
     Private granularity As SettingsEnumerations.GridType
     Private remoteDrillingSettings As RemoteDrillingSettings
@@ -43,7 +43,7 @@ Public Class RemoteDrillingSettingsSection
         Return New DevComponents.DotNetBar.SuperTabItem() {Me.tab_overlays}
     End Function
 
-    Public Overrides Function GetHelpId() As Aegis.TopicIds.HelpTopicIds
+    Public Overrides Function GetHelpId() As TopicIds.HelpTopicIds
         Return TopicIds.HelpTopicIds.IDH_TOPIC_REMOTE_DRILLING_2
     End Function
 

@@ -16,7 +16,7 @@ Public Class RemoveReportsCommand
         _binaryReportsCollection = container
         ' Reports are keyed by reference, so distinct objects that compare equal keep separate
         ' saved positions. Listing the same object twice makes Add throw.
-        _binaryReportsIndices = New Dictionary(Of BinaryReport, Integer)(New ReferenceEqualityComparer(Of BinaryReport))
+        _binaryReportsIndices = New Dictionary(Of BinaryReport, Integer)(New UUBase.Common.EqualityComparers.ObjectReferenceComparer())
     End Sub
 
     Public Overrides ReadOnly Property CommandName As String

@@ -20,6 +20,110 @@ Partial Public Class Report
 
     Public Property FileName As String
 
+#Region "Constructors"
+
+    ''' <summary>An empty report on a portrait letter page.</summary>
+    Public Sub New()
+        _PaperSize = New Drawing.Printing.PaperSize("Letter", 850, 1100)
+        _ID = String.Empty
+        _description = String.Empty
+    End Sub
+
+    ''' <summary>The report read from the stream (see Read).</summary>
+    Public Sub New(inputStream As Stream)
+        Me.New()
+        Read(inputStream)
+    End Sub
+
+    ''' <summary>A copy of the report, pages included; a template stays a template.</summary>
+    Public Sub New(source As Report)
+        Me.New()
+        CopyFrom(source, source.Template)
+        For Each page As ReportPage In source
+            Add(page.Clone())
+        Next
+    End Sub
+
+    ''' <summary>The project report the template makes: each of its pages once, for the project.</summary>
+    Public Sub New(template As Report, project As Project)
+        Me.New()
+        Expand(template, Function(context) 1, Sub(page) page.Project = project)
+    End Sub
+
+    ''' <summary>
+    ''' The scenario report the template makes: a ring-set page for each ring set of the scenario,
+    ''' a blast page for each blast, the others once.
+    ''' </summary>
+    Public Sub New(template As Report, scenario As Scenario)
+        Me.New()
+        Expand(template, Function(context)
+                             Select Case context
+                                 Case IReportItem.ItemContext.RingSet : Return scenario.RingSets.Count
+                                 Case IReportItem.ItemContext.Blast : Return scenario.Blasts.Count
+                                 Case Else : Return 1
+                             End Select
+                         End Function,
+               Sub(page) page.Scenario = scenario)
+    End Sub
+
+    ''' <summary>The ring-set report the template makes: a ring (or slot) page for each ring of the ring set, the others once.</summary>
+    Public Sub New(template As Report, ringSet As RingSet)
+        Me.New()
+        Expand(template, Function(context) If(context = IReportItem.ItemContext.Ring OrElse context = IReportItem.ItemContext.Slot, ringSet.RingEntities.Count, 1),
+               Sub(page) page.RingSet = ringSet)
+    End Sub
+
+    ''' <summary>The blast report the template makes: each of its pages once, for the blast.</summary>
+    Public Sub New(template As Report, blast As Blast)
+        Me.New()
+        Expand(template, Function(context) 1, Sub(page) page.Blast = blast)
+    End Sub
+
+    Private Sub CopyFrom(source As Report, template As Boolean)
+        _ReportType = source.Type
+        _Template = template
+        _PaperSize = source.PaperSize
+        _Landscape = source.Landscape
+        _ID = source.ID
+        _description = source.Description
+        _Thumbnail = source.Thumbnail
+        _LargeThumbnail = source.LargeThumbnail
+        _InterleavePages = source.InterleavePages
+        ReportSettings = source.ReportSettings
+    End Sub
+
+    ''' <summary>
+    ''' Makes the report's pages from the template's: each template page as many times as its
+    ''' context asks (page index 0, 1, ...), all of one page first, or the pages taken in turn for
+    ''' each index when the template interleaves its pages; each page gets the report's context.
+    ''' </summary>
+    Private Sub Expand(template As Report, countFor As Func(Of IReportItem.ItemContext, Integer), setContext As Action(Of ReportPage))
+        CopyFrom(template, False)
+        Dim counts = template.Select(Function(page) Math.Max(1, countFor(page.Context))).ToList()
+        Dim makePage = Sub(templatePage As ReportPage, index As Integer)
+                           Dim page = templatePage.Clone()
+                           page.Template = False
+                           Add(page)
+                           setContext(page)
+                           page.Index = index
+                       End Sub
+        If _InterleavePages Then
+            For index = 0 To If(counts.Count = 0, -1, counts.Max() - 1)
+                For i = 0 To template.Count - 1
+                    If index < counts(i) Then makePage(template(i), index)
+                Next
+            Next
+        Else
+            For i = 0 To template.Count - 1
+                For index = 0 To counts(i) - 1
+                    makePage(template(i), index)
+                Next
+            Next
+        End If
+    End Sub
+
+#End Region
+
     Public Enum ReportType
         ScenarioReport
         RingSetReport
@@ -49,7 +153,7 @@ Partial Public Class Report
 
     Public Const NAME_PROPERTY_IDENTIFIER As String = "Name"
     Private _ID As String
-    Public Property ID As String
+    Public Property ID As String Implements IGalleryObject.ID
         Get
             Return _ID
         End Get
@@ -62,7 +166,7 @@ Partial Public Class Report
 
     Public Const DESCRIPTION_PROPERTY_IDENTIFIER As String = "Description"
     Private _description As String
-    Public Property Description As String
+    Public Property Description As String Implements IGalleryObject.Description
         Get
             Return _description
         End Get
@@ -184,6 +288,12 @@ Partial Public Class Report
             Return _Thumbnail
         End Get
     End Property
+
+    ''' <summary>The preview drawn at the given size (Nothing when the report has no preview).</summary>
+    Public Function generateThumbnail(width As Integer, height As Integer) As Drawing.Image Implements IGalleryObject.generateThumbnail
+        If Preview Is Nothing Then Return Nothing
+        Return New Drawing.Bitmap(Preview, width, height)
+    End Function
 
     ''' <summary>
     ''' The Remote drilling models are a dictionary of point to RemoteDrillingModel which hold the design of remote drilling.
@@ -395,7 +505,7 @@ Partial Public Class Report
         _ImageCache = New Dictionary(Of Integer, Drawing.Image)
 
         For Each page In Me
-            For Each item In page
+            For Each item As IReportItem In page
                 Dim reportItemImage = TryCast(item, ImageReportItem)
                 If reportItemImage Is Nothing Then Continue For
                 reportItemImage.ImageIndex = -1
@@ -502,7 +612,7 @@ Partial Public Class Report
         ' Restores the shared images BuildImageCache removed. Only items with a bank index of 0 or
         ' more were cleared.
         For Each page As ReportPage In Me
-            For Each item In page
+            For Each item As IReportItem In page
                 Dim reportItemImage = TryCast(item, ImageReportItem)
                 If reportItemImage IsNot Nothing AndAlso reportItemImage.IsAggregatable AndAlso reportItemImage.ImageIndex >= 0 Then
                     reportItemImage.Image = _ImageCache(reportItemImage.ImageIndex)
@@ -538,7 +648,7 @@ Partial Public Class Report
     ''' </summary>
     Public Overloads Function Clone() As Report
         Using ms As New IO.MemoryStream()
-            Me.Write(ms, Version.Current)
+            Me.Write(ms, calmeZo.Aegis.Base.Version.MostRecent)
             ms.Position = 0
             Return New Report(ms) With {.FileName = FileName}
         End Using
@@ -795,7 +905,7 @@ Partial Public Class Report
     ''' </summary>
     Protected Overridable Sub Dispose(disposing As Boolean)
         If Not _disposed Then
-            For Each item In Items
+            For Each item As ReportPage In Items
                 item.Dispose()
             Next
             If _Thumbnail IsNot Nothing Then

@@ -255,7 +255,7 @@ Partial Public Class ReportEditor
         '
         'btn_preivous_page
         '
-        Me.btn_preivous_page.Image = Global.Aegis.My.Resources.Aegis3.arrow_left_16x16
+        Me.btn_preivous_page.Image = Global.Aegis.My.Resources.Resources.arrow_left_16x16
         Me.btn_preivous_page.Name = "btn_preivous_page"
         resources.ApplyResources(Me.btn_preivous_page, "btn_preivous_page")
         '
@@ -276,7 +276,7 @@ Partial Public Class ReportEditor
         '
         'btn_next_page
         '
-        Me.btn_next_page.Image = Global.Aegis.My.Resources.Aegis3.arrow_right_16x16
+        Me.btn_next_page.Image = Global.Aegis.My.Resources.Resources.arrow_right_16x16
         Me.btn_next_page.Name = "btn_next_page"
         resources.ApplyResources(Me.btn_next_page, "btn_next_page")
         '
@@ -353,7 +353,7 @@ Partial Public Class ReportEditor
         '
         'btn_close
         '
-        Me.btn_close.Image = Global.Aegis.My.Resources.Aegis3.close_window_32x32
+        Me.btn_close.Image = Global.Aegis.My.Resources.Resources.close_window_32x32
         Me.btn_close.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_close.Name = "btn_close"
         Me.btn_close.SubItemsExpandWidth = 14
@@ -380,7 +380,7 @@ Partial Public Class ReportEditor
         '
         'btn_help
         '
-        Me.btn_help.Image = Global.Aegis.My.Resources.Aegis3.help_32x32
+        Me.btn_help.Image = Global.Aegis.My.Resources.Resources.help_32x32
         Me.btn_help.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_help.Name = "btn_help"
         Me.btn_help.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.mi_help_editor, Me.mi_help_items})
@@ -418,7 +418,7 @@ Partial Public Class ReportEditor
         '
         'btn_hole_expansion_expression
         '
-        Me.btn_hole_expansion_expression.Image = Global.Aegis.My.Resources.Aegis3.function_32x32
+        Me.btn_hole_expansion_expression.Image = Global.Aegis.My.Resources.Resources.function_32x32
         Me.btn_hole_expansion_expression.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_hole_expansion_expression.Name = "btn_hole_expansion_expression"
         Me.btn_hole_expansion_expression.SubItemsExpandWidth = 14
@@ -442,7 +442,7 @@ Partial Public Class ReportEditor
         'btn_cad_view_pan
         '
         Me.btn_cad_view_pan.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.btn_cad_view_pan.Image = Global.Aegis.My.Resources.Aegis3.pan_48x48
+        Me.btn_cad_view_pan.Image = Global.Aegis.My.Resources.Resources.pan_48x48
         Me.btn_cad_view_pan.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_cad_view_pan.Name = "btn_cad_view_pan"
         Me.btn_cad_view_pan.SubItemsExpandWidth = 14
@@ -499,7 +499,7 @@ Partial Public Class ReportEditor
         'btn_ring_view_grid
         '
         Me.btn_ring_view_grid.AutoCheckOnClick = True
-        Me.btn_ring_view_grid.Image = Global.Aegis.My.Resources.Aegis3.grid_48x48
+        Me.btn_ring_view_grid.Image = Global.Aegis.My.Resources.Resources.grid_48x48
         Me.btn_ring_view_grid.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_ring_view_grid.Name = "btn_ring_view_grid"
         Me.btn_ring_view_grid.SubItemsExpandWidth = 14
@@ -509,7 +509,7 @@ Partial Public Class ReportEditor
         '
         'btn_ring_view_item_settings
         '
-        Me.btn_ring_view_item_settings.Image = Global.Aegis.My.Resources.Aegis3.settings_options_40x40
+        Me.btn_ring_view_item_settings.Image = Global.Aegis.My.Resources.Resources.settings_options_40x40
         Me.btn_ring_view_item_settings.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_ring_view_item_settings.Name = "btn_ring_view_item_settings"
         Me.btn_ring_view_item_settings.SubItemsExpandWidth = 14
@@ -585,7 +585,7 @@ Partial Public Class ReportEditor
         '
         Me.btn_slot_grid.AutoCheckOnClick = True
         Me.btn_slot_grid.AutoCollapseOnClick = False
-        Me.btn_slot_grid.Image = Global.Aegis.My.Resources.Aegis3.grid_48x48
+        Me.btn_slot_grid.Image = Global.Aegis.My.Resources.Resources.grid_48x48
         Me.btn_slot_grid.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_slot_grid.Name = "btn_slot_grid"
         Me.btn_slot_grid.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.mi_slot_grid_settings})
@@ -595,7 +595,7 @@ Partial Public Class ReportEditor
         '
         'mi_slot_grid_settings
         '
-        Me.mi_slot_grid_settings.Image = Global.Aegis.My.Resources.Aegis3.settings_options_16x16
+        Me.mi_slot_grid_settings.Image = Global.Aegis.My.Resources.Resources.settings_options_16x16
         Me.mi_slot_grid_settings.Name = "mi_slot_grid_settings"
         resources.ApplyResources(Me.mi_slot_grid_settings, "mi_slot_grid_settings")
         '
@@ -617,7 +617,7 @@ Partial Public Class ReportEditor
         'btn_items_insert
         '
         Me.btn_items_insert.AutoExpandOnClick = True
-        Me.btn_items_insert.Image = Global.Aegis.My.Resources.Aegis3.report_items_shapes_32x32
+        Me.btn_items_insert.Image = Global.Aegis.My.Resources.Resources.report_items_shapes_32x32
         Me.btn_items_insert.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_items_insert.Name = "btn_items_insert"
         Me.btn_items_insert.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.mi_item_rectangle, Me.mi_item_text, Me.mi_item_image, Me.mi_item_arrow, Me.mi_item_table, Me.mi_item_dimension, Me.mi_item_scale, Me.mi_cad_image, Me.label_lines, Me.mi_item_line, Me.mi_line_arrow, Me.mi_line_double_arrow})
@@ -626,31 +626,31 @@ Partial Public Class ReportEditor
         '
         'mi_item_rectangle
         '
-        Me.mi_item_rectangle.Image = Global.Aegis.My.Resources.Aegis3.rectangle_16x16
+        Me.mi_item_rectangle.Image = Global.Aegis.My.Resources.Resources.rectangle_16x16
         Me.mi_item_rectangle.Name = "mi_item_rectangle"
         resources.ApplyResources(Me.mi_item_rectangle, "mi_item_rectangle")
         '
         'mi_item_text
         '
-        Me.mi_item_text.Image = Global.Aegis.My.Resources.Aegis3.text_16x16
+        Me.mi_item_text.Image = Global.Aegis.My.Resources.Resources.text_16x16
         Me.mi_item_text.Name = "mi_item_text"
         resources.ApplyResources(Me.mi_item_text, "mi_item_text")
         '
         'mi_item_image
         '
-        Me.mi_item_image.Image = Global.Aegis.My.Resources.Aegis3.picture_16x16
+        Me.mi_item_image.Image = Global.Aegis.My.Resources.Resources.picture_16x16
         Me.mi_item_image.Name = "mi_item_image"
         resources.ApplyResources(Me.mi_item_image, "mi_item_image")
         '
         'mi_item_arrow
         '
-        Me.mi_item_arrow.Image = Global.Aegis.My.Resources.Aegis3.arrow_right_16x16
+        Me.mi_item_arrow.Image = Global.Aegis.My.Resources.Resources.arrow_right_16x16
         Me.mi_item_arrow.Name = "mi_item_arrow"
         resources.ApplyResources(Me.mi_item_arrow, "mi_item_arrow")
         '
         'mi_item_table
         '
-        Me.mi_item_table.Image = Global.Aegis.My.Resources.Aegis3.window_spreadsheet_16x16
+        Me.mi_item_table.Image = Global.Aegis.My.Resources.Resources.window_spreadsheet_16x16
         Me.mi_item_table.Name = "mi_item_table"
         resources.ApplyResources(Me.mi_item_table, "mi_item_table")
         '
@@ -686,26 +686,26 @@ Partial Public Class ReportEditor
         '
         'mi_item_line
         '
-        Me.mi_item_line.Image = Global.Aegis.My.Resources.Aegis3.line_item_16x16
+        Me.mi_item_line.Image = Global.Aegis.My.Resources.Resources.line_item_16x16
         Me.mi_item_line.Name = "mi_item_line"
         resources.ApplyResources(Me.mi_item_line, "mi_item_line")
         '
         'mi_line_arrow
         '
-        Me.mi_line_arrow.Image = Global.Aegis.My.Resources.Aegis3.line_arrow_item_16x16
+        Me.mi_line_arrow.Image = Global.Aegis.My.Resources.Resources.line_arrow_item_16x16
         Me.mi_line_arrow.Name = "mi_line_arrow"
         resources.ApplyResources(Me.mi_line_arrow, "mi_line_arrow")
         '
         'mi_line_double_arrow
         '
-        Me.mi_line_double_arrow.Image = Global.Aegis.My.Resources.Aegis3.line_double_arrow_item_16x16
+        Me.mi_line_double_arrow.Image = Global.Aegis.My.Resources.Resources.line_double_arrow_item_16x16
         Me.mi_line_double_arrow.Name = "mi_line_double_arrow"
         resources.ApplyResources(Me.mi_line_double_arrow, "mi_line_double_arrow")
         '
         'btn_items_project
         '
         Me.btn_items_project.AutoExpandOnClick = True
-        Me.btn_items_project.Image = Global.Aegis.My.Resources.Aegis3.report_items_project_32x32
+        Me.btn_items_project.Image = Global.Aegis.My.Resources.Resources.report_items_project_32x32
         Me.btn_items_project.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_items_project.Name = "btn_items_project"
         Me.btn_items_project.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.mi_project_table, Me.mi_project_legend, Me.mi_project_comparison, Me.mi_project_reference_line, Me.mi_project_explosives, Me.MenuItem22, Me.mi_remote_drilling, Me.mi_project_compare_scenario_costs, Me.mi_project_compare_ringset_costs, Me.mi_project_compare_explosive_costs, Me.mi_project_compare_detonator_costs, Me.mi_project_compare_primer_costs})
@@ -714,7 +714,7 @@ Partial Public Class ReportEditor
         '
         'mi_project_table
         '
-        Me.mi_project_table.Image = Global.Aegis.My.Resources.Aegis3.project_table_16x16
+        Me.mi_project_table.Image = Global.Aegis.My.Resources.Resources.project_table_16x16
         Me.mi_project_table.Name = "mi_project_table"
         resources.ApplyResources(Me.mi_project_table, "mi_project_table")
         '
@@ -782,26 +782,26 @@ Partial Public Class ReportEditor
         '
         'mi_project_compare_explosive_costs
         '
-        Me.mi_project_compare_explosive_costs.Image = Global.Aegis.My.Resources.Aegis3.explosive_cost_16x16
+        Me.mi_project_compare_explosive_costs.Image = Global.Aegis.My.Resources.Resources.explosive_cost_16x16
         Me.mi_project_compare_explosive_costs.Name = "mi_project_compare_explosive_costs"
         resources.ApplyResources(Me.mi_project_compare_explosive_costs, "mi_project_compare_explosive_costs")
         '
         'mi_project_compare_detonator_costs
         '
-        Me.mi_project_compare_detonator_costs.Image = Global.Aegis.My.Resources.Aegis3.detonator_cost_16x16
+        Me.mi_project_compare_detonator_costs.Image = Global.Aegis.My.Resources.Resources.detonator_cost_16x16
         Me.mi_project_compare_detonator_costs.Name = "mi_project_compare_detonator_costs"
         resources.ApplyResources(Me.mi_project_compare_detonator_costs, "mi_project_compare_detonator_costs")
         '
         'mi_project_compare_primer_costs
         '
-        Me.mi_project_compare_primer_costs.Image = Global.Aegis.My.Resources.Aegis3.primer_cost_16x16
+        Me.mi_project_compare_primer_costs.Image = Global.Aegis.My.Resources.Resources.primer_cost_16x16
         Me.mi_project_compare_primer_costs.Name = "mi_project_compare_primer_costs"
         resources.ApplyResources(Me.mi_project_compare_primer_costs, "mi_project_compare_primer_costs")
         '
         'btn_items_scenario
         '
         Me.btn_items_scenario.AutoExpandOnClick = True
-        Me.btn_items_scenario.Image = Global.Aegis.My.Resources.Aegis3.report_items_scenario_32x32
+        Me.btn_items_scenario.Image = Global.Aegis.My.Resources.Resources.report_items_scenario_32x32
         Me.btn_items_scenario.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_items_scenario.Name = "btn_items_scenario"
         Me.btn_items_scenario.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.mi_scenario_blast_summary, Me.mi_scenario_properties, Me.mi_scenario_ringset_summary, Me.MenuItem1, Me.ExtendedHoleTableButton, Me.mi_scenario_explosive_table, Me.MenuItem17, Me.mi_scenario_costs, Me.mi_scenario_ring_costs, Me.mi_scenario_ring_costs_summary, Me.mi_scenario_blast_costs, Me.mi_scenario_explosive_cost, Me.mi_scenario_primer_cost, Me.mi_scenario_detonator_cost})
@@ -810,25 +810,25 @@ Partial Public Class ReportEditor
         '
         'mi_scenario_blast_summary
         '
-        Me.mi_scenario_blast_summary.Image = Global.Aegis.My.Resources.Aegis3.blast_table_16x16
+        Me.mi_scenario_blast_summary.Image = Global.Aegis.My.Resources.Resources.blast_table_16x16
         Me.mi_scenario_blast_summary.Name = "mi_scenario_blast_summary"
         resources.ApplyResources(Me.mi_scenario_blast_summary, "mi_scenario_blast_summary")
         '
         'mi_scenario_properties
         '
-        Me.mi_scenario_properties.Image = Global.Aegis.My.Resources.Aegis3.scenario_properties_table_16x16
+        Me.mi_scenario_properties.Image = Global.Aegis.My.Resources.Resources.scenario_properties_table_16x16
         Me.mi_scenario_properties.Name = "mi_scenario_properties"
         resources.ApplyResources(Me.mi_scenario_properties, "mi_scenario_properties")
         '
         'mi_scenario_ringset_summary
         '
-        Me.mi_scenario_ringset_summary.Image = Global.Aegis.My.Resources.Aegis3.ringset_table_16x16
+        Me.mi_scenario_ringset_summary.Image = Global.Aegis.My.Resources.Resources.ringset_table_16x16
         Me.mi_scenario_ringset_summary.Name = "mi_scenario_ringset_summary"
         resources.ApplyResources(Me.mi_scenario_ringset_summary, "mi_scenario_ringset_summary")
         '
         'MenuItem1
         '
-        Me.MenuItem1.Image = Global.Aegis.My.Resources.Aegis3.ring_table_16x16
+        Me.MenuItem1.Image = Global.Aegis.My.Resources.Resources.ring_table_16x16
         Me.MenuItem1.Name = "MenuItem1"
         resources.ApplyResources(Me.MenuItem1, "MenuItem1")
         '
@@ -871,50 +871,50 @@ Partial Public Class ReportEditor
         'mi_scenario_costs
         '
         Me.mi_scenario_costs.BeginGroup = True
-        Me.mi_scenario_costs.Image = Global.Aegis.My.Resources.Aegis3.scenario_costs_16x16
+        Me.mi_scenario_costs.Image = Global.Aegis.My.Resources.Resources.scenario_costs_16x16
         Me.mi_scenario_costs.Name = "mi_scenario_costs"
         resources.ApplyResources(Me.mi_scenario_costs, "mi_scenario_costs")
         '
         'mi_scenario_ring_costs
         '
-        Me.mi_scenario_ring_costs.Image = Global.Aegis.My.Resources.Aegis3.ringset_costs_16x16
+        Me.mi_scenario_ring_costs.Image = Global.Aegis.My.Resources.Resources.ringset_costs_16x16
         Me.mi_scenario_ring_costs.Name = "mi_scenario_ring_costs"
         resources.ApplyResources(Me.mi_scenario_ring_costs, "mi_scenario_ring_costs")
         '
         'mi_scenario_ring_costs_summary
         '
-        Me.mi_scenario_ring_costs_summary.Image = Global.Aegis.My.Resources.Aegis3.ring_costs_16x16
+        Me.mi_scenario_ring_costs_summary.Image = Global.Aegis.My.Resources.Resources.ring_costs_16x16
         Me.mi_scenario_ring_costs_summary.Name = "mi_scenario_ring_costs_summary"
         resources.ApplyResources(Me.mi_scenario_ring_costs_summary, "mi_scenario_ring_costs_summary")
         '
         'mi_scenario_blast_costs
         '
-        Me.mi_scenario_blast_costs.Image = Global.Aegis.My.Resources.Aegis3.blast_cost_16x16
+        Me.mi_scenario_blast_costs.Image = Global.Aegis.My.Resources.Resources.blast_cost_16x16
         Me.mi_scenario_blast_costs.Name = "mi_scenario_blast_costs"
         resources.ApplyResources(Me.mi_scenario_blast_costs, "mi_scenario_blast_costs")
         '
         'mi_scenario_explosive_cost
         '
-        Me.mi_scenario_explosive_cost.Image = Global.Aegis.My.Resources.Aegis3.explosive_cost_16x16
+        Me.mi_scenario_explosive_cost.Image = Global.Aegis.My.Resources.Resources.explosive_cost_16x16
         Me.mi_scenario_explosive_cost.Name = "mi_scenario_explosive_cost"
         resources.ApplyResources(Me.mi_scenario_explosive_cost, "mi_scenario_explosive_cost")
         '
         'mi_scenario_primer_cost
         '
-        Me.mi_scenario_primer_cost.Image = Global.Aegis.My.Resources.Aegis3.primer_cost_16x16
+        Me.mi_scenario_primer_cost.Image = Global.Aegis.My.Resources.Resources.primer_cost_16x16
         Me.mi_scenario_primer_cost.Name = "mi_scenario_primer_cost"
         resources.ApplyResources(Me.mi_scenario_primer_cost, "mi_scenario_primer_cost")
         '
         'mi_scenario_detonator_cost
         '
-        Me.mi_scenario_detonator_cost.Image = Global.Aegis.My.Resources.Aegis3.detonator_cost_16x16
+        Me.mi_scenario_detonator_cost.Image = Global.Aegis.My.Resources.Resources.detonator_cost_16x16
         Me.mi_scenario_detonator_cost.Name = "mi_scenario_detonator_cost"
         resources.ApplyResources(Me.mi_scenario_detonator_cost, "mi_scenario_detonator_cost")
         '
         'btn_items_ringset
         '
         Me.btn_items_ringset.AutoExpandOnClick = True
-        Me.btn_items_ringset.Image = Global.Aegis.My.Resources.Aegis3.report_items_ringset_32x32
+        Me.btn_items_ringset.Image = Global.Aegis.My.Resources.Resources.report_items_ringset_32x32
         Me.btn_items_ringset.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_items_ringset.Name = "btn_items_ringset"
         Me.btn_items_ringset.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.mi_ringset_summary, Me.mi_ringset_long_section_view, Me.mi_ringset_planview, Me.btn_delay_timing_view_rs, Me.mi_ring_view_by_index_rs, Me.mi_ringset_properties, Me.mi_ringset_hole_table, Me.mi_ringset_drill_angle, Me.mi_ringset_length_diameter, Me.mi_ringset_explosives, Me.btn_rs_primer_table, Me.MenuItem4, Me.mi_ringset_costs, Me.mi_ringset_ring_costs, Me.mi_ringset_explosive_costs, Me.mi_ringset_primer_costs, Me.mi_ringset_detonator_costs})
@@ -923,19 +923,19 @@ Partial Public Class ReportEditor
         '
         'mi_ringset_summary
         '
-        Me.mi_ringset_summary.Image = Global.Aegis.My.Resources.Aegis3.ring_table_16x16
+        Me.mi_ringset_summary.Image = Global.Aegis.My.Resources.Resources.ring_table_16x16
         Me.mi_ringset_summary.Name = "mi_ringset_summary"
         resources.ApplyResources(Me.mi_ringset_summary, "mi_ringset_summary")
         '
         'mi_ringset_long_section_view
         '
-        Me.mi_ringset_long_section_view.Image = Global.Aegis.My.Resources.Aegis3.long_view_item_16x16
+        Me.mi_ringset_long_section_view.Image = Global.Aegis.My.Resources.Resources.long_view_item_16x16
         Me.mi_ringset_long_section_view.Name = "mi_ringset_long_section_view"
         resources.ApplyResources(Me.mi_ringset_long_section_view, "mi_ringset_long_section_view")
         '
         'mi_ringset_planview
         '
-        Me.mi_ringset_planview.Image = Global.Aegis.My.Resources.Aegis3.plan_view_item_16x16
+        Me.mi_ringset_planview.Image = Global.Aegis.My.Resources.Resources.plan_view_item_16x16
         Me.mi_ringset_planview.Name = "mi_ringset_planview"
         resources.ApplyResources(Me.mi_ringset_planview, "mi_ringset_planview")
         '
@@ -951,7 +951,7 @@ Partial Public Class ReportEditor
         '
         'mi_ringset_properties
         '
-        Me.mi_ringset_properties.Image = Global.Aegis.My.Resources.Aegis3.ringset_information_16x16
+        Me.mi_ringset_properties.Image = Global.Aegis.My.Resources.Resources.ringset_information_16x16
         Me.mi_ringset_properties.Name = "mi_ringset_properties"
         resources.ApplyResources(Me.mi_ringset_properties, "mi_ringset_properties")
         '
@@ -1009,38 +1009,38 @@ Partial Public Class ReportEditor
         'mi_ringset_costs
         '
         Me.mi_ringset_costs.BeginGroup = True
-        Me.mi_ringset_costs.Image = Global.Aegis.My.Resources.Aegis3.ringset_costs_16x16
+        Me.mi_ringset_costs.Image = Global.Aegis.My.Resources.Resources.ringset_costs_16x16
         Me.mi_ringset_costs.Name = "mi_ringset_costs"
         resources.ApplyResources(Me.mi_ringset_costs, "mi_ringset_costs")
         '
         'mi_ringset_ring_costs
         '
-        Me.mi_ringset_ring_costs.Image = Global.Aegis.My.Resources.Aegis3.ring_costs_16x16
+        Me.mi_ringset_ring_costs.Image = Global.Aegis.My.Resources.Resources.ring_costs_16x16
         Me.mi_ringset_ring_costs.Name = "mi_ringset_ring_costs"
         resources.ApplyResources(Me.mi_ringset_ring_costs, "mi_ringset_ring_costs")
         '
         'mi_ringset_explosive_costs
         '
-        Me.mi_ringset_explosive_costs.Image = Global.Aegis.My.Resources.Aegis3.explosive_cost_16x16
+        Me.mi_ringset_explosive_costs.Image = Global.Aegis.My.Resources.Resources.explosive_cost_16x16
         Me.mi_ringset_explosive_costs.Name = "mi_ringset_explosive_costs"
         resources.ApplyResources(Me.mi_ringset_explosive_costs, "mi_ringset_explosive_costs")
         '
         'mi_ringset_primer_costs
         '
-        Me.mi_ringset_primer_costs.Image = Global.Aegis.My.Resources.Aegis3.primer_cost_16x16
+        Me.mi_ringset_primer_costs.Image = Global.Aegis.My.Resources.Resources.primer_cost_16x16
         Me.mi_ringset_primer_costs.Name = "mi_ringset_primer_costs"
         resources.ApplyResources(Me.mi_ringset_primer_costs, "mi_ringset_primer_costs")
         '
         'mi_ringset_detonator_costs
         '
-        Me.mi_ringset_detonator_costs.Image = Global.Aegis.My.Resources.Aegis3.detonator_cost_16x16
+        Me.mi_ringset_detonator_costs.Image = Global.Aegis.My.Resources.Resources.detonator_cost_16x16
         Me.mi_ringset_detonator_costs.Name = "mi_ringset_detonator_costs"
         resources.ApplyResources(Me.mi_ringset_detonator_costs, "mi_ringset_detonator_costs")
         '
         'btn_items_ring
         '
         Me.btn_items_ring.AutoExpandOnClick = True
-        Me.btn_items_ring.Image = Global.Aegis.My.Resources.Aegis3.report_items_ring_32x32
+        Me.btn_items_ring.Image = Global.Aegis.My.Resources.Resources.report_items_ring_32x32
         Me.btn_items_ring.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_items_ring.Name = "btn_items_ring"
         Me.btn_items_ring.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.mi_ring_table, Me.mi_ring_view, Me.mi_ring_properties, Me.mi_ring_block_model_evaluation_results, Me.mi_ring_diameter, Me.mi_ring_explosive, Me.mi_ring_azimuth, Me.btn_r_primer_table, Me.MenuItem3, Me.mi_ring_costs, Me.mi_ring_context_hole_costs, Me.mi_ring_explosive_costs, Me.mi_ring_primer_costs, Me.mi_ring_detonator_costs})
@@ -1049,19 +1049,19 @@ Partial Public Class ReportEditor
         '
         'mi_ring_table
         '
-        Me.mi_ring_table.Image = Global.Aegis.My.Resources.Aegis3.ring_table_16x16
+        Me.mi_ring_table.Image = Global.Aegis.My.Resources.Resources.ring_table_16x16
         Me.mi_ring_table.Name = "mi_ring_table"
         resources.ApplyResources(Me.mi_ring_table, "mi_ring_table")
         '
         'mi_ring_view
         '
-        Me.mi_ring_view.Image = Global.Aegis.My.Resources.Aegis3.ring_view_item2_16x16
+        Me.mi_ring_view.Image = Global.Aegis.My.Resources.Resources.ring_view_item2_16x16
         Me.mi_ring_view.Name = "mi_ring_view"
         resources.ApplyResources(Me.mi_ring_view, "mi_ring_view")
         '
         'mi_ring_properties
         '
-        Me.mi_ring_properties.Image = Global.Aegis.My.Resources.Aegis3.ring_information_16x16
+        Me.mi_ring_properties.Image = Global.Aegis.My.Resources.Resources.ring_information_16x16
         Me.mi_ring_properties.Name = "mi_ring_properties"
         resources.ApplyResources(Me.mi_ring_properties, "mi_ring_properties")
         '
@@ -1072,13 +1072,13 @@ Partial Public Class ReportEditor
         '
         'mi_ring_diameter
         '
-        Me.mi_ring_diameter.Image = Global.Aegis.My.Resources.Aegis3.hole_diameter_table_16x16
+        Me.mi_ring_diameter.Image = Global.Aegis.My.Resources.Resources.hole_diameter_table_16x16
         Me.mi_ring_diameter.Name = "mi_ring_diameter"
         resources.ApplyResources(Me.mi_ring_diameter, "mi_ring_diameter")
         '
         'mi_ring_explosive
         '
-        Me.mi_ring_explosive.Image = Global.Aegis.My.Resources.Aegis3.explosive_table_16x16
+        Me.mi_ring_explosive.Image = Global.Aegis.My.Resources.Resources.explosive_table_16x16
         Me.mi_ring_explosive.Name = "mi_ring_explosive"
         resources.ApplyResources(Me.mi_ring_explosive, "mi_ring_explosive")
         '
@@ -1121,38 +1121,38 @@ Partial Public Class ReportEditor
         'mi_ring_costs
         '
         Me.mi_ring_costs.BeginGroup = True
-        Me.mi_ring_costs.Image = Global.Aegis.My.Resources.Aegis3.ring_costs_16x16
+        Me.mi_ring_costs.Image = Global.Aegis.My.Resources.Resources.ring_costs_16x16
         Me.mi_ring_costs.Name = "mi_ring_costs"
         resources.ApplyResources(Me.mi_ring_costs, "mi_ring_costs")
         '
         'mi_ring_context_hole_costs
         '
-        Me.mi_ring_context_hole_costs.Image = Global.Aegis.My.Resources.Aegis3.hole_cost_16x16
+        Me.mi_ring_context_hole_costs.Image = Global.Aegis.My.Resources.Resources.hole_cost_16x16
         Me.mi_ring_context_hole_costs.Name = "mi_ring_context_hole_costs"
         resources.ApplyResources(Me.mi_ring_context_hole_costs, "mi_ring_context_hole_costs")
         '
         'mi_ring_explosive_costs
         '
-        Me.mi_ring_explosive_costs.Image = Global.Aegis.My.Resources.Aegis3.explosive_cost_16x16
+        Me.mi_ring_explosive_costs.Image = Global.Aegis.My.Resources.Resources.explosive_cost_16x16
         Me.mi_ring_explosive_costs.Name = "mi_ring_explosive_costs"
         resources.ApplyResources(Me.mi_ring_explosive_costs, "mi_ring_explosive_costs")
         '
         'mi_ring_primer_costs
         '
-        Me.mi_ring_primer_costs.Image = Global.Aegis.My.Resources.Aegis3.primer_cost_16x16
+        Me.mi_ring_primer_costs.Image = Global.Aegis.My.Resources.Resources.primer_cost_16x16
         Me.mi_ring_primer_costs.Name = "mi_ring_primer_costs"
         resources.ApplyResources(Me.mi_ring_primer_costs, "mi_ring_primer_costs")
         '
         'mi_ring_detonator_costs
         '
-        Me.mi_ring_detonator_costs.Image = Global.Aegis.My.Resources.Aegis3.detonator_cost_16x16
+        Me.mi_ring_detonator_costs.Image = Global.Aegis.My.Resources.Resources.detonator_cost_16x16
         Me.mi_ring_detonator_costs.Name = "mi_ring_detonator_costs"
         resources.ApplyResources(Me.mi_ring_detonator_costs, "mi_ring_detonator_costs")
         '
         'btn_items_blast
         '
         Me.btn_items_blast.AutoExpandOnClick = True
-        Me.btn_items_blast.Image = Global.Aegis.My.Resources.Aegis3.report_items_blast_32x32
+        Me.btn_items_blast.Image = Global.Aegis.My.Resources.Resources.report_items_blast_32x32
         Me.btn_items_blast.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_items_blast.Name = "btn_items_blast"
         Me.btn_items_blast.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.mi_blast_properties, Me.mi_blast_sequence_table, Me.mi_weight_per_delay_table, Me.mi_blast_explosive_summary, Me.mi_blastPlanView, Me.mi_plan_view_blast_timing, Me.mi_ring_view_by_index_blast, Me.btn_blast_primer_count, Me.MenuItem5, Me.mi_blast_costs, Me.mi_blast_explosive_costs, Me.mi_blast_detonator_costs, Me.mi_blast_primer_costs})
@@ -1161,7 +1161,7 @@ Partial Public Class ReportEditor
         '
         'mi_blast_properties
         '
-        Me.mi_blast_properties.Image = Global.Aegis.My.Resources.Aegis3.blast_information_16x16
+        Me.mi_blast_properties.Image = Global.Aegis.My.Resources.Resources.blast_information_16x16
         Me.mi_blast_properties.Name = "mi_blast_properties"
         resources.ApplyResources(Me.mi_blast_properties, "mi_blast_properties")
         '
@@ -1229,32 +1229,32 @@ Partial Public Class ReportEditor
         'mi_blast_costs
         '
         Me.mi_blast_costs.BeginGroup = True
-        Me.mi_blast_costs.Image = Global.Aegis.My.Resources.Aegis3.blast_cost_16x16
+        Me.mi_blast_costs.Image = Global.Aegis.My.Resources.Resources.blast_cost_16x16
         Me.mi_blast_costs.Name = "mi_blast_costs"
         resources.ApplyResources(Me.mi_blast_costs, "mi_blast_costs")
         '
         'mi_blast_explosive_costs
         '
-        Me.mi_blast_explosive_costs.Image = Global.Aegis.My.Resources.Aegis3.explosive_cost_16x16
+        Me.mi_blast_explosive_costs.Image = Global.Aegis.My.Resources.Resources.explosive_cost_16x16
         Me.mi_blast_explosive_costs.Name = "mi_blast_explosive_costs"
         resources.ApplyResources(Me.mi_blast_explosive_costs, "mi_blast_explosive_costs")
         '
         'mi_blast_detonator_costs
         '
-        Me.mi_blast_detonator_costs.Image = Global.Aegis.My.Resources.Aegis3.detonator_cost_16x16
+        Me.mi_blast_detonator_costs.Image = Global.Aegis.My.Resources.Resources.detonator_cost_16x16
         Me.mi_blast_detonator_costs.Name = "mi_blast_detonator_costs"
         resources.ApplyResources(Me.mi_blast_detonator_costs, "mi_blast_detonator_costs")
         '
         'mi_blast_primer_costs
         '
-        Me.mi_blast_primer_costs.Image = Global.Aegis.My.Resources.Aegis3.primer_cost_16x16
+        Me.mi_blast_primer_costs.Image = Global.Aegis.My.Resources.Resources.primer_cost_16x16
         Me.mi_blast_primer_costs.Name = "mi_blast_primer_costs"
         resources.ApplyResources(Me.mi_blast_primer_costs, "mi_blast_primer_costs")
         '
         'btn_items_slot
         '
         Me.btn_items_slot.AutoExpandOnClick = True
-        Me.btn_items_slot.Image = Global.Aegis.My.Resources.Aegis3.report_items_slot_32x32
+        Me.btn_items_slot.Image = Global.Aegis.My.Resources.Resources.report_items_slot_32x32
         Me.btn_items_slot.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_items_slot.Name = "btn_items_slot"
         Me.btn_items_slot.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.mi_slot_view, Me.mi_slot_table, Me.mi_slot_costs, Me.mi_slot_explosive_costs, Me.mi_slot_detonator_costs, Me.mi_slot_primer_costs})
@@ -1263,38 +1263,38 @@ Partial Public Class ReportEditor
         '
         'mi_slot_view
         '
-        Me.mi_slot_view.Image = Global.Aegis.My.Resources.Aegis3.slot_pattern_16x16
+        Me.mi_slot_view.Image = Global.Aegis.My.Resources.Resources.slot_pattern_16x16
         Me.mi_slot_view.Name = "mi_slot_view"
         resources.ApplyResources(Me.mi_slot_view, "mi_slot_view")
         '
         'mi_slot_table
         '
-        Me.mi_slot_table.Image = Global.Aegis.My.Resources.Aegis3.slot_pattern_table_16x16
+        Me.mi_slot_table.Image = Global.Aegis.My.Resources.Resources.slot_pattern_table_16x16
         Me.mi_slot_table.Name = "mi_slot_table"
         resources.ApplyResources(Me.mi_slot_table, "mi_slot_table")
         '
         'mi_slot_costs
         '
         Me.mi_slot_costs.BeginGroup = True
-        Me.mi_slot_costs.Image = Global.Aegis.My.Resources.Aegis3.slot_cost_16x16
+        Me.mi_slot_costs.Image = Global.Aegis.My.Resources.Resources.slot_cost_16x16
         Me.mi_slot_costs.Name = "mi_slot_costs"
         resources.ApplyResources(Me.mi_slot_costs, "mi_slot_costs")
         '
         'mi_slot_explosive_costs
         '
-        Me.mi_slot_explosive_costs.Image = Global.Aegis.My.Resources.Aegis3.explosive_cost_16x16
+        Me.mi_slot_explosive_costs.Image = Global.Aegis.My.Resources.Resources.explosive_cost_16x16
         Me.mi_slot_explosive_costs.Name = "mi_slot_explosive_costs"
         resources.ApplyResources(Me.mi_slot_explosive_costs, "mi_slot_explosive_costs")
         '
         'mi_slot_detonator_costs
         '
-        Me.mi_slot_detonator_costs.Image = Global.Aegis.My.Resources.Aegis3.detonator_cost_16x16
+        Me.mi_slot_detonator_costs.Image = Global.Aegis.My.Resources.Resources.detonator_cost_16x16
         Me.mi_slot_detonator_costs.Name = "mi_slot_detonator_costs"
         resources.ApplyResources(Me.mi_slot_detonator_costs, "mi_slot_detonator_costs")
         '
         'mi_slot_primer_costs
         '
-        Me.mi_slot_primer_costs.Image = Global.Aegis.My.Resources.Aegis3.primer_cost_16x16
+        Me.mi_slot_primer_costs.Image = Global.Aegis.My.Resources.Resources.primer_cost_16x16
         Me.mi_slot_primer_costs.Name = "mi_slot_primer_costs"
         resources.ApplyResources(Me.mi_slot_primer_costs, "mi_slot_primer_costs")
         '
@@ -1312,32 +1312,32 @@ Partial Public Class ReportEditor
         Me.btn_items_arrange.AutoExpandOnClick = True
         Me.btn_items_arrange.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.btn_items_arrange.Enabled = False
-        Me.btn_items_arrange.Image = Global.Aegis.My.Resources.Aegis3.arrange_bring_to_front_16x16
+        Me.btn_items_arrange.Image = Global.Aegis.My.Resources.Resources.arrange_bring_to_front_16x16
         Me.btn_items_arrange.Name = "btn_items_arrange"
         Me.btn_items_arrange.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.mi_arrange_to_front, Me.mi_arrange_to_back, Me.mi_arrange_forward, Me.mi_arrange_backward})
         resources.ApplyResources(Me.btn_items_arrange, "btn_items_arrange")
         '
         'mi_arrange_to_front
         '
-        Me.mi_arrange_to_front.Image = Global.Aegis.My.Resources.Aegis3.arrange_bring_to_front_16x16
+        Me.mi_arrange_to_front.Image = Global.Aegis.My.Resources.Resources.arrange_bring_to_front_16x16
         Me.mi_arrange_to_front.Name = "mi_arrange_to_front"
         resources.ApplyResources(Me.mi_arrange_to_front, "mi_arrange_to_front")
         '
         'mi_arrange_to_back
         '
-        Me.mi_arrange_to_back.Image = Global.Aegis.My.Resources.Aegis3.arrange_send_to_back_16x16
+        Me.mi_arrange_to_back.Image = Global.Aegis.My.Resources.Resources.arrange_send_to_back_16x16
         Me.mi_arrange_to_back.Name = "mi_arrange_to_back"
         resources.ApplyResources(Me.mi_arrange_to_back, "mi_arrange_to_back")
         '
         'mi_arrange_forward
         '
-        Me.mi_arrange_forward.Image = Global.Aegis.My.Resources.Aegis3.arrange_bring_forward_16x16
+        Me.mi_arrange_forward.Image = Global.Aegis.My.Resources.Resources.arrange_bring_forward_16x16
         Me.mi_arrange_forward.Name = "mi_arrange_forward"
         resources.ApplyResources(Me.mi_arrange_forward, "mi_arrange_forward")
         '
         'mi_arrange_backward
         '
-        Me.mi_arrange_backward.Image = Global.Aegis.My.Resources.Aegis3.arrange_send_backward_16x16
+        Me.mi_arrange_backward.Image = Global.Aegis.My.Resources.Resources.arrange_send_backward_16x16
         Me.mi_arrange_backward.Name = "mi_arrange_backward"
         resources.ApplyResources(Me.mi_arrange_backward, "mi_arrange_backward")
         '
@@ -1345,7 +1345,7 @@ Partial Public Class ReportEditor
         '
         Me.btn_items_delete.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.btn_items_delete.Enabled = False
-        Me.btn_items_delete.Image = Global.Aegis.My.Resources.Aegis3.delete_16x16
+        Me.btn_items_delete.Image = Global.Aegis.My.Resources.Resources.delete_16x16
         Me.btn_items_delete.Name = "btn_items_delete"
         Me.SuperTooltip1.SetSuperTooltip(Me.btn_items_delete, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("btn_items_delete.SuperTooltip"), resources.GetString("btn_items_delete.SuperTooltip1"), resources.GetString("btn_items_delete.SuperTooltip2"), CType(resources.GetObject("btn_items_delete.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("btn_items_delete.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("btn_items_delete.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("btn_items_delete.SuperTooltip6"), Boolean), CType(resources.GetObject("btn_items_delete.SuperTooltip7"), Boolean), CType(resources.GetObject("btn_items_delete.SuperTooltip8"), System.Drawing.Size)))
         resources.ApplyResources(Me.btn_items_delete, "btn_items_delete")
@@ -1354,7 +1354,7 @@ Partial Public Class ReportEditor
         '
         Me.btn_items_gallery.AutoExpandOnClick = True
         Me.btn_items_gallery.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.btn_items_gallery.Image = Global.Aegis.My.Resources.Aegis3.pictures_16x16
+        Me.btn_items_gallery.Image = Global.Aegis.My.Resources.Resources.pictures_16x16
         Me.btn_items_gallery.Name = "btn_items_gallery"
         resources.ApplyResources(Me.btn_items_gallery, "btn_items_gallery")
         '
@@ -1376,7 +1376,7 @@ Partial Public Class ReportEditor
         '
         'btn_page_add
         '
-        Me.btn_page_add.Image = Global.Aegis.My.Resources.Aegis3.document_add_32x321
+        Me.btn_page_add.Image = Global.Aegis.My.Resources.Resources.document_add_32x321
         Me.btn_page_add.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_page_add.Name = "btn_page_add"
         Me.btn_page_add.SubItemsExpandWidth = 14
@@ -1393,19 +1393,19 @@ Partial Public Class ReportEditor
         '
         'btn_page_up
         '
-        Me.btn_page_up.Image = Global.Aegis.My.Resources.Aegis3.document_up_16x16
+        Me.btn_page_up.Image = Global.Aegis.My.Resources.Resources.document_up_16x16
         Me.btn_page_up.Name = "btn_page_up"
         resources.ApplyResources(Me.btn_page_up, "btn_page_up")
         '
         'btn_page_down
         '
-        Me.btn_page_down.Image = Global.Aegis.My.Resources.Aegis3.document_down_16x16
+        Me.btn_page_down.Image = Global.Aegis.My.Resources.Resources.document_down_16x16
         Me.btn_page_down.Name = "btn_page_down"
         resources.ApplyResources(Me.btn_page_down, "btn_page_down")
         '
         'btn_page_delete
         '
-        Me.btn_page_delete.Image = Global.Aegis.My.Resources.Aegis3.document_delete_16x16
+        Me.btn_page_delete.Image = Global.Aegis.My.Resources.Resources.document_delete_16x16
         Me.btn_page_delete.Name = "btn_page_delete"
         resources.ApplyResources(Me.btn_page_delete, "btn_page_delete")
         '
@@ -1428,7 +1428,7 @@ Partial Public Class ReportEditor
         '
         'btn_print_preview
         '
-        Me.btn_print_preview.Image = Global.Aegis.My.Resources.Aegis3.print_preview_32x32
+        Me.btn_print_preview.Image = Global.Aegis.My.Resources.Resources.print_preview_32x32
         Me.btn_print_preview.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_print_preview.Name = "btn_print_preview"
         Me.btn_print_preview.SubItemsExpandWidth = 14
@@ -1436,7 +1436,7 @@ Partial Public Class ReportEditor
         '
         'btn_print
         '
-        Me.btn_print.Image = Global.Aegis.My.Resources.Aegis3.print_32x32
+        Me.btn_print.Image = Global.Aegis.My.Resources.Resources.print_32x32
         Me.btn_print.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_print.Name = "btn_print"
         Me.btn_print.SubItemsExpandWidth = 14
@@ -1445,7 +1445,7 @@ Partial Public Class ReportEditor
         'btn_print_orientation
         '
         Me.btn_print_orientation.AutoExpandOnClick = True
-        Me.btn_print_orientation.Image = Global.Aegis.My.Resources.Aegis3.document_orientation_32x32
+        Me.btn_print_orientation.Image = Global.Aegis.My.Resources.Resources.document_orientation_32x32
         Me.btn_print_orientation.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_print_orientation.Name = "btn_print_orientation"
         Me.btn_print_orientation.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.btn_print_orientation_portrait, Me.btn_print_orientation_landscape})
@@ -1454,13 +1454,13 @@ Partial Public Class ReportEditor
         '
         'btn_print_orientation_portrait
         '
-        Me.btn_print_orientation_portrait.Image = Global.Aegis.My.Resources.Aegis3.document_portrait_16x16
+        Me.btn_print_orientation_portrait.Image = Global.Aegis.My.Resources.Resources.document_portrait_16x16
         Me.btn_print_orientation_portrait.Name = "btn_print_orientation_portrait"
         resources.ApplyResources(Me.btn_print_orientation_portrait, "btn_print_orientation_portrait")
         '
         'btn_print_orientation_landscape
         '
-        Me.btn_print_orientation_landscape.Image = Global.Aegis.My.Resources.Aegis3.Document_Landscape_16x16
+        Me.btn_print_orientation_landscape.Image = Global.Aegis.My.Resources.Resources.Document_Landscape_16x16
         Me.btn_print_orientation_landscape.Name = "btn_print_orientation_landscape"
         resources.ApplyResources(Me.btn_print_orientation_landscape, "btn_print_orientation_landscape")
         '
@@ -1514,7 +1514,7 @@ Partial Public Class ReportEditor
         '
         'btn_clipboard_paste
         '
-        Me.btn_clipboard_paste.Image = Global.Aegis.My.Resources.Aegis3.clipboard_paste_32x23
+        Me.btn_clipboard_paste.Image = Global.Aegis.My.Resources.Resources.clipboard_paste_32x23
         Me.btn_clipboard_paste.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_clipboard_paste.Name = "btn_clipboard_paste"
         Me.btn_clipboard_paste.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.btn_clipboard_paste_multiple})
@@ -1524,7 +1524,7 @@ Partial Public Class ReportEditor
         '
         'btn_clipboard_paste_multiple
         '
-        Me.btn_clipboard_paste_multiple.Image = Global.Aegis.My.Resources.Aegis3.clipboard_paste_multipage_16x16
+        Me.btn_clipboard_paste_multiple.Image = Global.Aegis.My.Resources.Resources.clipboard_paste_multipage_16x16
         Me.btn_clipboard_paste_multiple.Name = "btn_clipboard_paste_multiple"
         resources.ApplyResources(Me.btn_clipboard_paste_multiple, "btn_clipboard_paste_multiple")
         '
@@ -1541,7 +1541,7 @@ Partial Public Class ReportEditor
         '
         Me.btn_clipboard_cut.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.btn_clipboard_cut.Enabled = False
-        Me.btn_clipboard_cut.Image = Global.Aegis.My.Resources.Aegis3.clipboard_cut
+        Me.btn_clipboard_cut.Image = Global.Aegis.My.Resources.Resources.clipboard_cut
         Me.btn_clipboard_cut.Name = "btn_clipboard_cut"
         Me.SuperTooltip1.SetSuperTooltip(Me.btn_clipboard_cut, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("btn_clipboard_cut.SuperTooltip"), resources.GetString("btn_clipboard_cut.SuperTooltip1"), resources.GetString("btn_clipboard_cut.SuperTooltip2"), CType(resources.GetObject("btn_clipboard_cut.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("btn_clipboard_cut.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("btn_clipboard_cut.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("btn_clipboard_cut.SuperTooltip6"), Boolean), CType(resources.GetObject("btn_clipboard_cut.SuperTooltip7"), Boolean), CType(resources.GetObject("btn_clipboard_cut.SuperTooltip8"), System.Drawing.Size)))
         resources.ApplyResources(Me.btn_clipboard_cut, "btn_clipboard_cut")
@@ -1550,7 +1550,7 @@ Partial Public Class ReportEditor
         '
         Me.btn_clipboard_copy.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.btn_clipboard_copy.Enabled = False
-        Me.btn_clipboard_copy.Image = Global.Aegis.My.Resources.Aegis3.clipboard_copy
+        Me.btn_clipboard_copy.Image = Global.Aegis.My.Resources.Resources.clipboard_copy
         Me.btn_clipboard_copy.Name = "btn_clipboard_copy"
         Me.SuperTooltip1.SetSuperTooltip(Me.btn_clipboard_copy, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("btn_clipboard_copy.SuperTooltip"), resources.GetString("btn_clipboard_copy.SuperTooltip1"), resources.GetString("btn_clipboard_copy.SuperTooltip2"), CType(resources.GetObject("btn_clipboard_copy.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("btn_clipboard_copy.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("btn_clipboard_copy.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("btn_clipboard_copy.SuperTooltip6"), Boolean), CType(resources.GetObject("btn_clipboard_copy.SuperTooltip7"), Boolean), CType(resources.GetObject("btn_clipboard_copy.SuperTooltip8"), System.Drawing.Size)))
         resources.ApplyResources(Me.btn_clipboard_copy, "btn_clipboard_copy")
@@ -1575,7 +1575,7 @@ Partial Public Class ReportEditor
         'btn_save
         '
         Me.btn_save.Enabled = False
-        Me.btn_save.Image = Global.Aegis.My.Resources.Aegis3.save_32x32
+        Me.btn_save.Image = Global.Aegis.My.Resources.Resources.save_32x32
         Me.btn_save.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_save.Name = "btn_save"
         Me.btn_save.SubItemsExpandWidth = 14
@@ -1584,7 +1584,7 @@ Partial Public Class ReportEditor
         '
         'btn_save_as
         '
-        Me.btn_save_as.Image = Global.Aegis.My.Resources.Aegis3.save_as_32x32
+        Me.btn_save_as.Image = Global.Aegis.My.Resources.Resources.save_as_32x32
         Me.btn_save_as.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_save_as.Name = "btn_save_as"
         Me.btn_save_as.SubItemsExpandWidth = 14
@@ -1593,7 +1593,7 @@ Partial Public Class ReportEditor
         '
         'btn_report_info
         '
-        Me.btn_report_info.Image = Global.Aegis.My.Resources.Aegis3.document_info_32x32
+        Me.btn_report_info.Image = Global.Aegis.My.Resources.Resources.document_info_32x32
         Me.btn_report_info.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_report_info.Name = "btn_report_info"
         Me.btn_report_info.SubItemsExpandWidth = 14
@@ -1601,7 +1601,7 @@ Partial Public Class ReportEditor
         '
         'btn_settings
         '
-        Me.btn_settings.Image = Global.Aegis.My.Resources.Aegis3.settings_options_32x32
+        Me.btn_settings.Image = Global.Aegis.My.Resources.Resources.settings_options_32x32
         Me.btn_settings.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_settings.Name = "btn_settings"
         Me.btn_settings.SubItemsExpandWidth = 14

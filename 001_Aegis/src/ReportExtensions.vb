@@ -24,7 +24,7 @@ Public Module ReportExtensions
         Dim existing_directory_names = Directory.GetDirectories(directoryName).ToList
         ' The tables folder name is made unique against the existing subfolders, so each export
         ' gets its own folder.
-        Dim tables_path As String = GetUniqueName(String.Format(My.Resources.UI_Strings.str_Tables, directoryName, CleanFileName(report.ID)), existing_directory_names, True, 0, False)
+        Dim tables_path As String = StringExtensions.GetUniqueName(String.Format(My.Resources.UI_Strings.str_Tables, directoryName, StringExtensions.CleanFileName(report.ID)), existing_directory_names, True, 0, False)
         Dim directory_to_save_to As String = If(create_folder_for_report, tables_path, directoryName)
         If create_folder_for_report Then Directory.CreateDirectory(tables_path)
         Dim exported_table_names As New List(Of String) 'keep track of the exported table names
@@ -34,7 +34,7 @@ Public Module ReportExtensions
                 If table_item Is Nothing OrElse Not table_item.HasData Then Continue For
                 ' Uniqueness is only checked against names exported in this call. Two tables with
                 ' the same generated name get different file names.
-                Dim table_name = GetUniqueName(If(include_report_name_in_file_name, String.Format("{0}-{1}", report.ID, table_item.GenerateFileName), table_item.GenerateFileName), exported_table_names, True, 0, False) 'no file should be overwritten from here.
+                Dim table_name = StringExtensions.GetUniqueName(If(include_report_name_in_file_name, String.Format("{0}-{1}", report.ID, table_item.GenerateFileName), table_item.GenerateFileName), exported_table_names, True, 0, False) 'no file should be overwritten from here.
                 exported_table_names.Add(table_name)
                 Dim file_path As String = String.Format("{0}\{1}", directory_to_save_to, table_name)
 
@@ -163,7 +163,7 @@ Public Module ReportExtensions
         Dim current_ring = ring_set.RingEntities(page.Index)
         Dim tempPath = String.Format("{0}-{1}", ring_set.ID, current_ring.Id)
         If includeReportNameInFileName Then tempPath = String.Format("{0}-{1}", reportName, tempPath)
-        tempPath = GetUniqueName(tempPath, exportedImageNames, True, 0, False)
+        tempPath = StringExtensions.GetUniqueName(tempPath, exportedImageNames, True, 0, False)
         Dim image_path = UUBase.Common.files.Paths.GenerateNewFileName(path, tempPath, ".jpg")
         Dim outputpath = System.IO.Path.Combine(path, UUBase.Common.files.Paths.MakeSafeFilename(image_path, "_"c))
 
@@ -175,13 +175,13 @@ Public Module ReportExtensions
     <System.Runtime.CompilerServices.Extension>
     Public Function CreateErrorTextItem(ByVal report_item As IReportItem) As IReportItem
         Dim error_dict As Dictionary(Of Type, String) = New Dictionary(Of Type, String)
-        error_dict.Add(GetType(Aegis.ReportPagesExplosiveSPEC), My.Resources.UI_Strings.str_There_was_problem_with_the_explosive)
-        error_dict.Add(GetType(Aegis.ReportPagesCurvesSPEC), My.Resources.UI_Strings.str_The_muck_pile_histogram_has_been)
-        error_dict.Add(GetType(Aegis.ReportPagesMuckpileTableSPEC), My.Resources.UI_Strings.str_The_muck_pile_table_item_has_been)
-        error_dict.Add(GetType(Aegis.ReportPagesPerBlastBarChartSPEC), My.Resources.UI_Strings.str_The_per_blast_bar_chart_item_has_been)
-        error_dict.Add(GetType(Aegis.ReportPagesVODGRAPHSPEC), My.Resources.UI_Strings.str_Fragmentation_Graph_Item_has_been)
-        error_dict.Add(GetType(Aegis.ReportPageGraph), My.Resources.UI_Strings.str_Graph_Item_has_been_depreciated)
-        error_dict.Add(GetType(Aegis.ReportPageVODGraph), My.Resources.UI_Strings.str_VOD_Graph_Item_has_been_depreciated)
+        error_dict.Add(GetType(ExplosiveTable_DEPRECATED), My.Resources.UI_Strings.str_There_was_problem_with_the_explosive)
+        error_dict.Add(GetType(MuckpileHistogramItem_DEPRECATED), My.Resources.UI_Strings.str_The_muck_pile_histogram_has_been)
+        error_dict.Add(GetType(MuckPileTableItem_DEPRECATED), My.Resources.UI_Strings.str_The_muck_pile_table_item_has_been)
+        error_dict.Add(GetType(PerBlastBarChartItem_DEPRECATED), My.Resources.UI_Strings.str_The_per_blast_bar_chart_item_has_been)
+        error_dict.Add(GetType(FragmentationGraphItem_DEPRECATED), My.Resources.UI_Strings.str_Fragmentation_Graph_Item_has_been)
+        error_dict.Add(GetType(GraphItem_DEPRECATED), My.Resources.UI_Strings.str_Graph_Item_has_been_depreciated)
+        error_dict.Add(GetType(VODGraphItem_DEPRECATED), My.Resources.UI_Strings.str_VOD_Graph_Item_has_been_depreciated)
 
         ' Matching is by exact type, so a subclass of a listed type gets Nothing.
         If Not error_dict.ContainsKey(report_item.GetType) Then Return Nothing

@@ -7,6 +7,21 @@ Imports UUBase.Common.DataStructures
 Partial Public Class ReportPage
   Inherits ReportItemCollection
 
+#Region "Constructors"
+
+  ''' <summary>An empty page.</summary>
+  Public Sub New()
+    MyBase.New(New List(Of IReportItem))
+  End Sub
+
+  ''' <summary>The page read from the stream (its items, see ReportItemCollection.ReadFromStream).</summary>
+  Public Sub New(inputStream As IO.Stream)
+    Me.New()
+    ReadFromStream(inputStream)
+  End Sub
+
+#End Region
+
 #Region "I. Members and properties"
 
 #Region "Listen for contents changed"
@@ -449,7 +464,7 @@ Partial Public Class ReportPage
   Private Sub CheckMasterCollectionContext()
     Dim itemContext As IReportItem.ItemContext = IReportItem.ItemContext.None
 
-    For Each item In Me
+    For Each item As IReportItem In Me
       If itemContext = IReportItem.ItemContext.None Then
         itemContext = item.Context
         Continue For
@@ -496,7 +511,7 @@ Partial Public Class ReportPage
     If Me._itemContext = IReportItem.ItemContext.None AndAlso itemContext = IReportItem.ItemContext.Ring Then
       Dim lastSlotViewItem As SlotViewItem
       Dim lastSlotTableItem As SlotTableItem
-      For Each item In Me
+      For Each item As IReportItem In Me
         lastSlotViewItem = TryCast(item, SlotViewItem)
         If lastSlotViewItem IsNot Nothing Then
           lastSlotViewItem.SpecificSlotIndex = Nothing
@@ -535,7 +550,7 @@ Partial Public Class ReportPage
 
   Public Shadows Function Clone() As ReportPage
     Dim ms As New System.IO.MemoryStream()
-    Me.WriteToStream(ms, calmeZo.Aegis.Base.Version.Version1000)
+    Me.WriteToStream(ms, calmeZo.Aegis.Base.Version.MostRecent)
     ' Rewind so that the constructor reads the stream from its start.
     ms.Position = 0
     ' Only Template, Project, RingSet, settings, Page and PageCount are copied onto the clone.

@@ -238,20 +238,20 @@ Public Class ReportPageEditor
         Me._contextMenu = CType(menu_bar.Items(0), DevComponents.DotNetBar.ButtonItem)
         Me._contextMenu.SubItems.Clear()
 
-        Me._copyMenuItem = New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Copy, My.Resources.IconResources.Clipboard_Copy)
+        Me._copyMenuItem = New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Copy, My.Resources.Resources.Clipboard_Copy)
         AddHandler Me._copyMenuItem.Click, Sub() Me.copy()
-        Me._cutMenuItem = New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Cut, My.Resources.IconResources.Clipboard_Cut)
+        Me._cutMenuItem = New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Cut, My.Resources.Resources.Clipboard_Cut)
         AddHandler Me._cutMenuItem.Click, Sub() Me.cut()
-        Me._pasteMenuItem = New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Paste, My.Resources.IconResources.Clipboard_Paste_16x16)
+        Me._pasteMenuItem = New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Paste, My.Resources.Resources.Clipboard_Paste_16x16)
         AddHandler Me._pasteMenuItem.Click, Sub() Me.paste(True)
-        Me._pasteMultipleMenuItem = New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Paste_into_multiple_pages, My.Resources.IconResources.Clipboard_Paste_Multipage_16x16)
+        Me._pasteMultipleMenuItem = New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Paste_into_multiple_pages, My.Resources.Resources.Clipboard_Paste_Multipage_16x16)
         AddHandler Me._pasteMultipleMenuItem.Click, Sub() Me.pasteMultiple(Me.Parent)
 
         Dim lock_items As Boolean = Me.SelectedItems.Where(Function(s) Not s.LockedLocation).Count() > 0
         If Me.SelectedItems.Count() = 0 Then
             lock_items = True
         End If
-        Me._lockMenuItem = New ContextMenuItem(menu_bar, If(lock_items, My.Resources.UI_Strings.str_Lock, My.Resources.UI_Strings.str_Unlock), If(lock_items, My.Resources.IconResources.Security_Lock_Gold_16x16, My.Resources.IconResources.Security_Unlock_Gold_16x16))
+        Me._lockMenuItem = New ContextMenuItem(menu_bar, If(lock_items, My.Resources.UI_Strings.str_Lock, My.Resources.UI_Strings.str_Unlock), If(lock_items, My.Resources.Resources.Security_Lock_Gold_16x16, My.Resources.Resources.Security_Unlock_Gold_16x16))
         Me._lockMenuItem.BeginGroup = True
         AddHandler Me._lockMenuItem.Click, Sub()
                                                For Each item As IReportItem In Me.SelectedItems
@@ -259,15 +259,15 @@ Public Class ReportPageEditor
                                                Next
                                            End Sub
 
-        Me._arrangeMenuItem = New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Arrange, My.Resources.IconResources.Arrange_Bring_To_Front_16x16)
+        Me._arrangeMenuItem = New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Arrange, My.Resources.Resources.Arrange_Bring_To_Front_16x16)
         Me._arrangeMenuItem.BeginGroup = True
-        Dim bring_to_front As New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Bring_To_Front, My.Resources.IconResources.Arrange_Bring_To_Front_16x16)
+        Dim bring_to_front As New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Bring_To_Front, My.Resources.Resources.Arrange_Bring_To_Front_16x16)
         AddHandler bring_to_front.Click, Sub() Me.BringSelectionToFront()
-        Dim bring_forward As New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Bring_Forward, My.Resources.IconResources.Arrange_Bring_Forward_16x16)
+        Dim bring_forward As New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Bring_Forward, My.Resources.Resources.Arrange_Bring_Forward_16x16)
         AddHandler bring_forward.Click, Sub() Me.bringSelectionForward()
-        Dim send_to_back As New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Send_To_Back, My.Resources.IconResources.Arrange_Send_To_Back_16x16)
+        Dim send_to_back As New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Send_To_Back, My.Resources.Resources.Arrange_Send_To_Back_16x16)
         AddHandler send_to_back.Click, Sub() Me.SendSelectionToBack()
-        Dim send_backward As New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Send_Backwards, My.Resources.IconResources.Arrange_Send_Backward_16x16)
+        Dim send_backward As New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Send_Backwards, My.Resources.Resources.Arrange_Send_Backward_16x16)
         AddHandler send_backward.Click, Sub() Me.SendSelectionBackward()
         ' The submenu order differs from creation order: front, back, forward, backward.
         Me._arrangeMenuItem.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {bring_to_front, send_to_back, bring_forward, send_backward})
@@ -284,11 +284,11 @@ Public Class ReportPageEditor
         AddHandler Me._panMenuItem.Click, Sub() Me.EditView()
         Me._viewportMenuItem.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {scale_down, scale_up, Me._panMenuItem})
 
-        Me._deleteMenuItem = New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Delete, My.Resources.IconResources.Delete_16x16)
+        Me._deleteMenuItem = New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Delete, My.Resources.Resources.Delete_16x16)
         Me._deleteMenuItem.BeginGroup = True
         AddHandler Me._deleteMenuItem.Click, Sub() Me.DeleteSelection()
 
-        Me._saveToGalleryMenuItem = New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Save_To_Gallery, My.Resources.IconResources.Save_16x16)
+        Me._saveToGalleryMenuItem = New ContextMenuItem(menu_bar, My.Resources.UI_Strings.str_Save_To_Gallery, My.Resources.Resources.Save_16x16)
         AddHandler Me._saveToGalleryMenuItem.Click, Sub() RaiseEvent SaveImageToGallery(Me, New EventArgs())
 
         Me._contextMenu.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me._cutMenuItem, Me._copyMenuItem, Me._pasteMenuItem, Me._pasteMultipleMenuItem, Me._arrangeMenuItem, Me._viewportMenuItem, Me._deleteMenuItem, Me._saveToGalleryMenuItem, Me._lockMenuItem})

@@ -134,6 +134,15 @@ Public Class ReportPrintDocument
 
     Private Const THUMBNAIL_SUPERSAMPLING As Integer = 2
 
+    ''' <summary>The document that previews and prints the report's pages on its paper, in its orientation.</summary>
+    Public Sub New(report As Report)
+        inReport = report
+        DocumentName = report.ID
+        DefaultPageSettings.PaperSize = report.PaperSize
+        DefaultPageSettings.Landscape = report.Landscape
+        updatePageMeasurements()
+    End Sub
+
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
     ''' <summary>

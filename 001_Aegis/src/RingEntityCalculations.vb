@@ -20,7 +20,7 @@ Public Module RingEntityCalculations
         Return AllHoles(re).SelectMany(Function(h) h.Charges).SelectMany(Function(c) c.primingPoints)
     End Function
 
-    Private Sub Add(Of TKey)(counts As Dictionary(Of TKey, Integer), key As TKey, count As Integer)
+    Private Sub AddCount(Of TKey)(counts As Dictionary(Of TKey, Integer), key As TKey, count As Integer)
         If counts.ContainsKey(key) Then counts(key) += count Else counts.Add(key, count)
     End Sub
 
@@ -40,7 +40,7 @@ Public Module RingEntityCalculations
     Public Function GetCountByPrimer(re As RingEntity) As Dictionary(Of Primer, Integer)
         Dim result As New Dictionary(Of Primer, Integer)
         For Each pp In AllPrimingPoints(re).Where(Function(p) p.Primer IsNot Nothing)
-            Add(result, pp.Primer, pp.NumberOfPrimers)
+            AddCount(result, pp.Primer, pp.NumberOfPrimers)
         Next
         Return result
     End Function
@@ -48,7 +48,7 @@ Public Module RingEntityCalculations
     Public Function GetCountByDetonator(re As RingEntity) As Dictionary(Of Detonator, Integer)
         Dim result As New Dictionary(Of Detonator, Integer)
         For Each pp In AllPrimingPoints(re).Where(Function(p) p.Detonator IsNot Nothing)
-            Add(result, pp.Detonator, pp.NumberOfDetonators)
+            AddCount(result, pp.Detonator, pp.NumberOfDetonators)
         Next
         Return result
     End Function
@@ -56,7 +56,7 @@ Public Module RingEntityCalculations
     Public Function GetCountByDetonatorAndDelay(re As RingEntity) As Dictionary(Of Tuple(Of Detonator, Double), Integer)
         Dim result As New Dictionary(Of Tuple(Of Detonator, Double), Integer)
         For Each pp In AllPrimingPoints(re).Where(Function(p) p.Detonator IsNot Nothing)
-            Add(result, Tuple.Create(pp.Detonator, pp.Delay), pp.NumberOfDetonators)
+            AddCount(result, Tuple.Create(pp.Detonator, pp.Delay), pp.NumberOfDetonators)
         Next
         Return result
     End Function
@@ -64,7 +64,7 @@ Public Module RingEntityCalculations
     Public Function GetCountByDetonatorAndLegLength(re As RingEntity) As Dictionary(Of Tuple(Of Detonator, Double), Integer)
         Dim result As New Dictionary(Of Tuple(Of Detonator, Double), Integer)
         For Each pp In AllPrimingPoints(re).Where(Function(p) p.Detonator IsNot Nothing)
-            Add(result, Tuple.Create(pp.Detonator, LegLength(pp)), pp.NumberOfDetonators)
+            AddCount(result, Tuple.Create(pp.Detonator, LegLength(pp)), pp.NumberOfDetonators)
         Next
         Return result
     End Function
@@ -72,7 +72,7 @@ Public Module RingEntityCalculations
     Public Function GetCountByDetonatorLegLengthAndDelay(re As RingEntity) As Dictionary(Of Tuple(Of Detonator, Double, Double), Integer)
         Dim result As New Dictionary(Of Tuple(Of Detonator, Double, Double), Integer)
         For Each pp In AllPrimingPoints(re).Where(Function(p) p.Detonator IsNot Nothing)
-            Add(result, Tuple.Create(pp.Detonator, LegLength(pp), pp.Delay), pp.NumberOfDetonators)
+            AddCount(result, Tuple.Create(pp.Detonator, LegLength(pp), pp.Delay), pp.NumberOfDetonators)
         Next
         Return result
     End Function

@@ -477,7 +477,7 @@ Public Module RingEntityExtensions
                             ' outline, and any inner polygons are dropped.
                             pointsOfPolygon.Add((New Point3(p.X, 0, p.Y)).transform(refPolyInverseTransformation.Rows))
                         Next
-                        ir.TunnelOutLines = IREDES.Core.Line.FromPoints(pointsOfPolygon)
+                        ir.TunnelOutLines = Global.IREDES.Core.Line.FromPoints(pointsOfPolygon)
 
                     End If
                 End If
@@ -727,7 +727,7 @@ Public Module RingEntityExtensions
                             }
 
             For Each hole In holeGroup.Value.Holes
-                Dim holeClone = HoleFactory.BinaryStreamClone(hole)
+                Dim holeClone = UUBase.Common.Core.HoleFactory.BinaryStreamClone(hole)
                 ' Cloned holes are marked as slot holes so they stay distinguishable in the new
                 ' ring.
                 holeClone.IsSlotHole = True
@@ -793,4 +793,11 @@ Public Module RingEntityExtensions
         ' This point is reached only when no in-blast charge violated the rules.
         re.PrimersManuallyChanged()
     End Sub
+
+    ''' <summary>The slot holes lying in one plane parallel to the ring, with the slot pivots in that plane.</summary>
+    Private Class HoleData
+        Public ReadOnly Property Holes As New List(Of Hole)
+        Public ReadOnly Property PivotPoints As New List(Of Point3)
+    End Class
+
 End Module

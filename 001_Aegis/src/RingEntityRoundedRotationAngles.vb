@@ -5,6 +5,7 @@ Imports UUBase.Common.Math
 Imports UUBase.Common.Math.Geometry
 Imports UUBase.Common.Math.Rounding
 Imports calmeZo.Utilities.DataStructures
+Imports UUBase.Common.DataStructures
 Imports System.Threading.Tasks
 
 Public Module RingEntityRoundedRotationAngles
@@ -369,7 +370,7 @@ Public Module RingEntityRoundedRotationAngles
 
         ' The trial rotation is applied to a copy, so the source hole keeps its geometry until
         ' UpdateObject commits a choice.
-        clone = HoleFactory.BinaryStreamClone(sourceHole)
+        clone = UUBase.Common.Core.HoleFactory.BinaryStreamClone(sourceHole)
         If clone Is Nothing Then Return Nothing
 
         Dim rounder As New Rounding(roundingOption, roundTo)

@@ -7,6 +7,14 @@ Partial Public Class RingGlyphDisplaySettingsSection
     ''' </summary>
     Private m_ring_glyph_display_settings As Settings.NewProjectSettings.RingSetLevelDisplaySettings.RingView.ToeGlyphPositions.RingGlyphDisplaySettings
 
+    Public Sub New(global_settings As GlobalSettings, settings As Settings.NewProjectSettings.RingSetLevelDisplaySettings.RingView.ToeGlyphPositions.RingGlyphDisplaySettings)
+        MyBase.New(global_settings, settings)
+        m_ring_glyph_display_settings = settings
+        node_glyph.Tag = tab_ring_glyphs
+        InitUIWithSettingVals()
+        AddHandler settings.PropertyChanged, AddressOf Handle_model_prop_changed
+    End Sub
+
     Private Sub InitUIWithSettingVals()
         cbo_position.Initialize(GetType(Settings.NewProjectSettings.RingSetLevelDisplaySettings.RingView.ToeGlyphPositions.RingGlyphDisplaySettings.ToeGlyphPositions), m_ring_glyph_display_settings.ToeGlyphPosition, 0)
     End Sub

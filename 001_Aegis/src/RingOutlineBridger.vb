@@ -5,6 +5,11 @@ Imports UU_CAD
 Public Class RingOutlineBridger
     Dim _outlineGenerator As RingOutlineGenerator
 
+    ''' <summary>A bridger whose ring outlines come from the given generator.</summary>
+    Public Sub New(outlineGenerator As RingOutlineGenerator)
+        _outlineGenerator = outlineGenerator
+    End Sub
+
     Const cTolerDist As Double = 0.0000001
 
     ''' <summary>
@@ -30,7 +35,7 @@ Public Class RingOutlineBridger
         Public Sub flipNormal()
             ' Centre is unchanged, and the normal is negated rather than recomputed from the
             ' reversed points.
-            _Polyline = New Polyline(Me.Polyline.Points.Reverse.ToList)
+            _Polyline = New Polyline(Enumerable.Reverse(Me.Polyline.Points).ToList)
             _Normal = -1 * Me.Normal
         End Sub
 

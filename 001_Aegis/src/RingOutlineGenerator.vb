@@ -44,6 +44,28 @@ Public Class RingOutlineGenerator
     Private restrictBySolidMesh As Boolean
 
 
+    ''' <summary>
+    ''' An outline drawn offset_left, offset_right, collar_offset and toe_offset beyond the
+    ''' ring's end holes, collars and toes (or its charges), optionally traced to the meshes of
+    ''' a type and kept within the stope outline.
+    ''' </summary>
+    Public Sub New(offset_left As Double, offset_right As Double, collar_offset As Double, toe_offset As Double,
+                   measure_from As MeasureFrom, offset_mode As OffsetMode, include_slot As Boolean, extend_to_mesh As Boolean,
+                   meshes As AegisMeshList, mesh_type As AegisMesh.MeshType, intersection As IntersectionPoint, limit_to_stope As Boolean)
+        backBoomOffset = offset_left
+        frontBoomOffset = offset_right
+        frontChargeOffset = collar_offset
+        backChargeOffset = toe_offset
+        direction = measure_from
+        offsetModeSetting = offset_mode
+        onlyUseHolesWithCharges = include_slot
+        useStopeBoundaries = extend_to_mesh
+        stopeBoundaries = meshes
+        stopeMeshType = mesh_type
+        intersectionPointMode = intersection
+        restrictBySolidMesh = limit_to_stope
+    End Sub
+
     Public Function GetRingOutline(ByVal re As RingEntity) As Polyline
         If re Is Nothing OrElse re.Ring Is Nothing OrElse re.ReferencePoint Is Nothing Then
             Return Nothing

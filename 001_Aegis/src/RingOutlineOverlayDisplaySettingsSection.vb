@@ -19,6 +19,13 @@ Public Class RingOutlineOverlayDisplaySettingsSection
     'container
     Private _container As RingOutlineOverlayDisplaySettings
 
+    Public Sub New(global_settings As GlobalSettings, settings As RingOutlineOverlayDisplaySettings)
+        MyBase.New(global_settings, settings)
+        _container = settings
+        InitializeControls()
+        AddHandler _container.PropertyChanged, AddressOf OnPropertyChanged
+    End Sub
+
     Private Sub InitializeControls()
         ' Handlers are attached before AddBindings, so the value each binding pushes into these
         ' checkboxes re-runs the enable and visibility toggles.
@@ -47,7 +54,7 @@ Public Class RingOutlineOverlayDisplaySettingsSection
             Me.cb_show_ring_outline.DataBindings.Clear()
             ' OnPropertyChanged writes each change to the container at once rather than waiting
             ' for validation.
-            Me.cb_show_ring_outline.DataBindings.Add(New Binding("Checked", Me._container, "ShowOutline", True, DataSourceUpdateMode.OnPropertyChanged))
+            Me.cb_show_ring_outline.DataBindings.Add(New Binding("Checked", Me._container, "Enabled", True, DataSourceUpdateMode.OnPropertyChanged))
             Me.cb_include_slot.DataBindings.Clear()
             Me.cb_include_slot.DataBindings.Add(New Binding("Checked", Me._container, "IncludeSlot", True, DataSourceUpdateMode.OnPropertyChanged))
             Me.dui_collar_offset.DataBindings.Clear()
@@ -59,11 +66,11 @@ Public Class RingOutlineOverlayDisplaySettingsSection
             Me.dui_right_offset.DataBindings.Clear()
             Me.dui_right_offset.DataBindings.Add(New Binding("Value", Me._container, "RightOffset", True, DataSourceUpdateMode.OnPropertyChanged))
             Me.lsp_outline_style.DataBindings.Clear()
-            Me.lsp_outline_style.DataBindings.Add(New Binding("SelectedLineStyle", Me._container, "OverlayStyle", True, DataSourceUpdateMode.OnPropertyChanged))
+            Me.lsp_outline_style.DataBindings.Add(New Binding("SelectedLineStyle", Me._container, "OutlineStyle", True, DataSourceUpdateMode.OnPropertyChanged))
             Me.cb_wireframe_enable.DataBindings.Clear()
-            Me.cb_wireframe_enable.DataBindings.Add(New Binding("Checked", Me._container, "WireframeEnable", True, DataSourceUpdateMode.OnPropertyChanged))
+            Me.cb_wireframe_enable.DataBindings.Add(New Binding("Checked", Me._container, "ExtendToMesh", True, DataSourceUpdateMode.OnPropertyChanged))
             Me.cb_stope_limit.DataBindings.Clear()
-            Me.cb_stope_limit.DataBindings.Add(New Binding("Checked", Me._container, "ShowStopeLimits", True, DataSourceUpdateMode.OnPropertyChanged))
+            Me.cb_stope_limit.DataBindings.Add(New Binding("Checked", Me._container, "LimitToStopeLimit", True, DataSourceUpdateMode.OnPropertyChanged))
         End If
     End Sub
     Private Sub OnShowOutlineChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)

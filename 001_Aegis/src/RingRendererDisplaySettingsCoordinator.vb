@@ -26,7 +26,8 @@ Public Class RingRendererDisplaySettingsCoordinator
     ''' settings are checked.
     ''' </summary>
     Public Sub New(setting As GlobalSettings)
-        Dim io As InteractionObject = setting.InteractionObject
+        Dim io As ProjectInteractionObject = setting.InteractionObject
+        _global = setting
         Dim pds As RingViewDisplaySettings
 
 
@@ -60,6 +61,11 @@ Public Class RingRendererDisplaySettingsCoordinator
             pds = Nothing
         End If
 
+        ' Another active ring set, or a change inside its display settings, is copied in; a change
+        ' inside the copied settings is reported as one update.
+        AddHandler io.ActiveStopeChanged, AddressOf OnDisplaySettingsChanged
+        AddHandler io.ActiveStope_DisplaySettingsPropertyChanged, AddressOf _global_PropertyChanged
+        _ring_renderer_settings.AddNestedPropertyChangedHandlers(AddressOf _ring_renderer_settings_PropertyChanged)
     End Sub
 #End Region
 

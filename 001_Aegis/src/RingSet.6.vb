@@ -179,7 +179,7 @@ Partial Public Class RingSet
                 For Each hole In _ring.Ring.Slot.Holes
                     ' Slot hole IDs are rewritten with the slot's Id on every call, before the
                     ' duplicate check, and they share holeIds with the ring's own holes.
-                    hole.Id = String.Format(My.Resources.UIHelper_RingFlagBlockHolePattern, _ring.Ring.Slot.Id, hole.Id)
+                    hole.Id = String.Format(My.Resources.UI_Strings.UIHelper_RingFlagBlockHolePattern, _ring.Ring.Slot.Id, hole.Id)
                     If holeIds.Contains(hole.Id) Then
                         Dim copyCount As Integer = 0
                         Dim holeId As String = hole.Id

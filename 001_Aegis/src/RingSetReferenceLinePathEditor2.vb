@@ -1,3 +1,4 @@
+Imports Aegis.Extensions
 Partial Class RingSetReferenceLinePathEditor2
 
     Private MyRingSetReferenceLineNode As RingSetReferenceLineNode

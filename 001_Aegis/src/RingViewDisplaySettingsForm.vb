@@ -12,6 +12,18 @@ Partial Public Class RingViewDisplaySettingsForm
   Private _values As RingViewDisplaySettings
 #End Region
 
+  ''' <summary>The ring view's settings of a ring set, edited in their pages.</summary>
+  Public Sub New(gs As GlobalSettings, values As RingViewDisplaySettings)
+    Me.New(gs, values, New RingViewDisplaySettingsSection(gs, values))
+  End Sub
+
+  Public Sub New(gs As GlobalSettings, values As RingViewDisplaySettings, section As RingViewDisplaySettingsSection)
+    MyBase.New(gs)
+    _values = values
+    _subSections.Add(section)
+    AddControls()
+  End Sub
+
   Private Sub GlobalSettingsValuesChage(ByVal s As Object, ByVal ev As EventArgs) Handles btn_reset_to_defaults.Click
     ' Copies the stored defaults into the edited values; does nothing unless both _global and
     ' _values are set.

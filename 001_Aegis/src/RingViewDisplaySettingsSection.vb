@@ -6,7 +6,7 @@ Public Class RingViewDisplaySettingsSection
     Inherits AbstractTreeBasedOptionsSection
 
 
-    Private _axesDisplaySettingsSection As AxesDisplaySettingsSection
+    Private _axesDisplaySettingsSection As AxisDisplaySettingsSection
     Private _primingPointDisplaySettingsSection As PrimingPointDisplaySettingsSection
     Private _ringOutlineOverlayDisplaySettingsSection As RingOutlineOverlayDisplaySettingsSection
     Private circleOverlayDisplaySettingsSection_roof_angle As CircleOverlayDisplaySettingsSection
@@ -14,6 +14,27 @@ Public Class RingViewDisplaySettingsSection
     Private _lastGridOverlaySetting As SettingsEnumerations.GridType
     Private _gridSettingsSection As RingGlyphDisplaySettingsSection
     Private displaySettings As RingViewDisplaySettings
+
+    ''' <summary>
+    ''' The ring view's settings: the overlays page (grid type) with the pages of the grid axes,
+    ''' priming points, ring outline, toe and collar circles and toe glyphs under it.
+    ''' </summary>
+    Public Sub New(global_settings As GlobalSettings, settings As RingViewDisplaySettings)
+        MyBase.New(global_settings, settings)
+        displaySettings = settings
+        _axesDisplaySettingsSection = New AxisDisplaySettingsSection(global_settings, settings.GridDisplaySettings)
+        _primingPointDisplaySettingsSection = New PrimingPointDisplaySettingsSection(global_settings, settings.PrimingPointDisplaySettings)
+        _ringOutlineOverlayDisplaySettingsSection = New RingOutlineOverlayDisplaySettingsSection(global_settings, settings.RingOutlineOverlayDisplaySettings)
+        circleOverlayDisplaySettingsSection_roof_angle = New CircleOverlayDisplaySettingsSection(global_settings, settings.ToeCircleOverlayDisplaySettings, My.Resources.UI_Strings.str_Show_Toe_Circles)
+        circleOverlayDisplaySettingsSection_rim_angle = New CircleOverlayDisplaySettingsSection(global_settings, settings.CollarCircleOverlayDisplaySettings, Nothing)
+        _gridSettingsSection = New RingGlyphDisplaySettingsSection(global_settings, settings.RingGlyphDisplaySettings)
+        For Each section As AbstractTreeBasedOptionsSection In {CType(_axesDisplaySettingsSection, AbstractTreeBasedOptionsSection), _primingPointDisplaySettingsSection,
+                                                                 _ringOutlineOverlayDisplaySettingsSection, circleOverlayDisplaySettingsSection_roof_angle,
+                                                                 circleOverlayDisplaySettingsSection_rim_angle, _gridSettingsSection}
+            AddSubSection(node_parent, section)
+        Next
+        AddHandler displaySettings.PropertyChanged, AddressOf systemSettings_PropertyChanged
+    End Sub
 
     Private Sub systemSettings_PropertyChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs)
 

@@ -799,7 +799,7 @@ Public NotInheritable Class RingViewDrawer
         reportY.Scale = scale
         reportY.LineStyle.Color = Color
         reportY.TextOffset = text_offset
-        reportY.SetDrawCondition(lineLength > minimumForLine OrElse lineLength.EffectivelyEquals(minimumForLine, 0.00001), lineLength > minimumForText OrElse lineLength.EffectivelyEquals(minimumForText, 0.00001))
+        reportY.SetDrawCondition(lineLength > minimumForLine OrElse UUBase.Extensions.DoubleExtensions.EffectivelyEquals(lineLength, minimumForLine, 0.00001), lineLength > minimumForText OrElse UUBase.Extensions.DoubleExtensions.EffectivelyEquals(lineLength, minimumForText, 0.00001))
         reportY.DrawInClip(g, clipRect)
     End Sub
 #End Region

@@ -1,7 +1,7 @@
 Public Class RingViewItemDisplaySettingsSection : Inherits AbstractTreeBasedOptionsSection
 
 #Region " declarations "
-    Private m_AxesDisplaySettingsSection As AxesDisplaySettingsSection
+    Private m_AxesDisplaySettingsSection As AxisDisplaySettingsSection
 
     Private m_PrimingPointSettingsSection As PrimingPointDisplaySettingsSection
     ''' <summary>

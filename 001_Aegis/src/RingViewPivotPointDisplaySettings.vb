@@ -3,6 +3,21 @@ Option Strict On
 Public Class RingViewPivotPointDisplaySettings
     Inherits PivotPointDisplaySettings
 
+    ''' <summary>
+    ''' Settings with pivot points hidden, no collar pivot lines and a default line style.
+    ''' </summary>
+    Public Sub New()
+        Me.New(False)
+    End Sub
+
+    ''' <summary>
+    ''' Settings with pivot points shown or hidden, no collar pivot lines and a default line style.
+    ''' </summary>
+    Public Sub New(showPivotPoints As Boolean)
+        MyBase.New(showPivotPoints)
+        _holecollarpivotlinestyle = New UUBase.Common.ObjectStyles.LineStyle2()
+    End Sub
+
     Public Const PI_SHOW_HOLE_COLLAR_PIVOT_LINES As String = "ShowHoleCollarPivotLines"
     Dim _showholecollarpivotlines As Boolean
     Public Property ShowHoleCollarPivotLines As Boolean

@@ -7,7 +7,7 @@ Public Module RingsetExtensions
     ''' but located some distance from that plane, based on the offset parameter
     ''' </summary>
     <System.Runtime.CompilerServices.Extension()>
-    Public Function GetPlaneFromElevationOffset(rs As RingSet, offset As Double, view As StopeLayoutControl.ViewType, azimuth_offset As Double) As Common.Math.Geometry.CoordinatePlane3
+    Public Function GetPlaneFromElevationOffset(rs As RingSet, offset As Double, view As StopeLayoutControl.ViewType, azimuth_offset As Double) As UUBase.Common.Math.Geometry.CoordinatePlane3
         If rs Is Nothing Then
             Return Nothing
         End If
@@ -23,44 +23,44 @@ Public Module RingsetExtensions
     End Function
 
     <System.Runtime.CompilerServices.Extension()>
-    Public Function GetLongSectionPlaneFromElevationOffset(rs As RingSet, offset As Double) As Common.Math.Geometry.CoordinatePlane3
+    Public Function GetLongSectionPlaneFromElevationOffset(rs As RingSet, offset As Double) As UUBase.Common.Math.Geometry.CoordinatePlane3
         If rs Is Nothing Then
             Return Nothing
         End If
 
-        Dim l As Common.Math.Geometry.Line = rs.GetReferenceVectorAndStartingPoint()
-        Dim v As Common.Math.Geometry.Vector3 = l.Direction
-        Dim o As Common.Math.Geometry.Point3 = l.Point
+        Dim l As UUBase.Common.Math.Geometry.Line = rs.GetReferenceVectorAndStartingPoint()
+        Dim v As UUBase.Common.Math.Geometry.Vector3 = l.Direction
+        Dim o As UUBase.Common.Math.Geometry.Point3 = l.Point
 
-        Dim long_dir = New Common.Math.Geometry.Vector3(v.x, v.y, 0).norm
+        Dim long_dir = New UUBase.Common.Math.Geometry.Vector3(v.x, v.y, 0).norm
         ' This is the horizontal perpendicular of the long direction. The offset moves the
         ' vertical section plane sideways along it, and a negative offset moves it to the other
         ' side.
-        Dim right_dir = long_dir.crossProduct(Common.Math.Geometry.Vector3.Up)
-        Return New Common.Math.Geometry.CoordinatePlane3(o + offset * right_dir, long_dir, Common.Math.Geometry.Vector3.Up)
+        Dim right_dir = long_dir.crossProduct(UUBase.Common.Math.Geometry.Vector3.Up)
+        Return New UUBase.Common.Math.Geometry.CoordinatePlane3(o + offset * right_dir, long_dir, UUBase.Common.Math.Geometry.Vector3.Up)
 
     End Function
 
     <System.Runtime.CompilerServices.Extension()>
-    Public Function GetPlanViewPlaneFromElevationOffset(rs As RingSet, offset As Double, azimuth_offset As Double) As Common.Math.Geometry.CoordinatePlane3
+    Public Function GetPlanViewPlaneFromElevationOffset(rs As RingSet, offset As Double, azimuth_offset As Double) As UUBase.Common.Math.Geometry.CoordinatePlane3
         If rs Is Nothing Then
             Return Nothing
         End If
 
-        Dim l As Common.Math.Geometry.Line = rs.GetReferenceVectorAndStartingPoint()
-        Dim v As Common.Math.Geometry.Vector3 = l.Direction
-        Dim o As Common.Math.Geometry.Point3 = l.Point
+        Dim l As UUBase.Common.Math.Geometry.Line = rs.GetReferenceVectorAndStartingPoint()
+        Dim v As UUBase.Common.Math.Geometry.Vector3 = l.Direction
+        Dim o As UUBase.Common.Math.Geometry.Point3 = l.Point
 
         ' The reference direction is flattened to the horizontal, so any dip of the reference line
         ' does not tilt the view.
-        Dim east_dir = New Common.Math.Geometry.Vector3(v.x, v.y, 0).norm
-        Dim dir_vertical_section As Common.Math.Geometry.Vector3 = east_dir.crossProduct(Common.Math.Geometry.Vector3.Down).norm
+        Dim east_dir = New UUBase.Common.Math.Geometry.Vector3(v.x, v.y, 0).norm
+        Dim dir_vertical_section As UUBase.Common.Math.Geometry.Vector3 = east_dir.crossProduct(UUBase.Common.Math.Geometry.Vector3.Down).norm
         ' The offset is added to the reference point's height. GetPlanViewPlaneFromElevation
         ' replaces the height instead.
-        Dim viewing_point = o + offset * Common.Math.Geometry.Vector3.Up
+        Dim viewing_point = o + offset * UUBase.Common.Math.Geometry.Vector3.Up
 
-        Dim updir As Common.Math.Geometry.Vector3 = dir_vertical_section
-        Dim vertsecdir As Common.Math.Geometry.Vector3 = east_dir
+        Dim updir As UUBase.Common.Math.Geometry.Vector3 = dir_vertical_section
+        Dim vertsecdir As UUBase.Common.Math.Geometry.Vector3 = east_dir
 
         ' NaN keeps the orientation taken from the ring set. Otherwise the value is a compass
         ' bearing in degrees, clockwise from +y. Up then points along the bearing and the
@@ -70,34 +70,34 @@ Public Module RingsetExtensions
             Dim az_rad = (azimuth_offset / 180) * Math.PI
             Dim c = Math.Cos(az_rad)
             Dim s = Math.Sin(az_rad)
-            updir = New Common.Math.Geometry.Vector3(s, c, 0)
-            vertsecdir = New Common.Math.Geometry.Vector3(c, -s, 0)
+            updir = New UUBase.Common.Math.Geometry.Vector3(s, c, 0)
+            vertsecdir = New UUBase.Common.Math.Geometry.Vector3(c, -s, 0)
         End If
 
-        Return New Common.Math.Geometry.CoordinatePlane3(viewing_point, vertsecdir, updir)
+        Return New UUBase.Common.Math.Geometry.CoordinatePlane3(viewing_point, vertsecdir, updir)
 
     End Function
 
     <System.Runtime.CompilerServices.Extension()>
-    Public Function GetPlanViewPlaneFromElevation(rs As RingSet, elevation As Double, azimuth_offset As Double) As Common.Math.Geometry.CoordinatePlane3
-        Dim viewing_point As Common.Math.Geometry.Point3
-        Dim vertsecdir As Common.Math.Geometry.Vector3
-        Dim updir As Common.Math.Geometry.Vector3
+    Public Function GetPlanViewPlaneFromElevation(rs As RingSet, elevation As Double, azimuth_offset As Double) As UUBase.Common.Math.Geometry.CoordinatePlane3
+        Dim viewing_point As UUBase.Common.Math.Geometry.Point3
+        Dim vertsecdir As UUBase.Common.Math.Geometry.Vector3
+        Dim updir As UUBase.Common.Math.Geometry.Vector3
 
         If rs Is Nothing Then
             Return Nothing
         End If
 
-        Dim l As Common.Math.Geometry.Line = rs.GetReferenceVectorAndStartingPoint()
-        Dim v As Common.Math.Geometry.Vector3 = l.Direction
-        Dim o As Common.Math.Geometry.Point3 = l.Point
+        Dim l As UUBase.Common.Math.Geometry.Line = rs.GetReferenceVectorAndStartingPoint()
+        Dim v As UUBase.Common.Math.Geometry.Vector3 = l.Direction
+        Dim o As UUBase.Common.Math.Geometry.Point3 = l.Point
 
 
-        Dim east_dir = New Common.Math.Geometry.Vector3(v.x, v.y, 0).norm
-        Dim dir_vertical_section As Common.Math.Geometry.Vector3 = east_dir.crossProduct(Common.Math.Geometry.Vector3.Down).norm
+        Dim east_dir = New UUBase.Common.Math.Geometry.Vector3(v.x, v.y, 0).norm
+        Dim dir_vertical_section As UUBase.Common.Math.Geometry.Vector3 = east_dir.crossProduct(UUBase.Common.Math.Geometry.Vector3.Down).norm
         ' x and y come from the reference point, and the height is set absolutely to the given
         ' elevation.
-        viewing_point = New Common.Math.Geometry.Point3(o.x, o.y, elevation)
+        viewing_point = New UUBase.Common.Math.Geometry.Point3(o.x, o.y, elevation)
         vertsecdir = east_dir
         updir = dir_vertical_section
 
@@ -105,11 +105,11 @@ Public Module RingsetExtensions
             Dim az_rad = (azimuth_offset / 180) * Math.PI
             Dim s = Math.Sin(az_rad)
             Dim c = Math.Cos(az_rad)
-            vertsecdir = New Common.Math.Geometry.Vector3(c, -s, 0)
-            updir = New Common.Math.Geometry.Vector3(s, c, 0)
+            vertsecdir = New UUBase.Common.Math.Geometry.Vector3(c, -s, 0)
+            updir = New UUBase.Common.Math.Geometry.Vector3(s, c, 0)
         End If
 
-        Return New Common.Math.Geometry.CoordinatePlane3(viewing_point, vertsecdir, updir)
+        Return New UUBase.Common.Math.Geometry.CoordinatePlane3(viewing_point, vertsecdir, updir)
 
     End Function
 
@@ -140,7 +140,7 @@ Public Module RingsetExtensions
                 Dim linevectorpoint = rs.GetReferenceVectorAndStartingPoint()
                 Dim v = linevectorpoint.Direction
                 Dim o = linevectorpoint.Point
-                Dim dir_vertical_section As Common.Math.Geometry.Vector3 = (New Common.Math.Geometry.Vector3(v.x, v.y, 0).norm).crossProduct(Common.Math.Geometry.Vector3.Down).norm
+                Dim dir_vertical_section As UUBase.Common.Math.Geometry.Vector3 = (New UUBase.Common.Math.Geometry.Vector3(v.x, v.y, 0).norm).crossProduct(UUBase.Common.Math.Geometry.Vector3.Down).norm
                 ' Swapping the Atan2 arguments measures the angle clockwise from north (+y), and
                 ' negating both and adding 180 shifts the range from -180..180 to about 0..360.
                 ' For example, a section direction of (1,0,0) gives -90 + 180 = 90, and (0,1,0)
@@ -170,22 +170,22 @@ Public Module RingsetExtensions
     ''' returns the vector and point from one of the rings and its holes.</returns>
     ''' <remarks>If the ring set has neither a reference line nor rings, this function will return Origin composed with East</remarks>
     <System.Runtime.CompilerServices.Extension()>
-    Public Function GetReferenceVectorAndStartingPoint(rs As RingSet) As Common.Math.Geometry.Line
-        Dim v As Common.Math.Geometry.Vector3
-        Dim o As Common.Math.Geometry.Point3
+    Public Function GetReferenceVectorAndStartingPoint(rs As RingSet) As UUBase.Common.Math.Geometry.Line
+        Dim v As UUBase.Common.Math.Geometry.Vector3
+        Dim o As UUBase.Common.Math.Geometry.Point3
 
         If rs Is Nothing Then
             Return Nothing
         End If
 
-        v = Common.Math.Geometry.Vector3.East
-        o = Common.Math.Geometry.Point3.Origin
+        v = UUBase.Common.Math.Geometry.Vector3.East
+        o = UUBase.Common.Math.Geometry.Point3.Origin
 
         If rs.ReferenceLine IsNot Nothing Then
             ' Only the first segment's direction and the first point are used, even when the path
             ' bends. DirectCast throws if ReferenceLine is not a PiecewiseLinearPath3.
-            v = DirectCast(rs.ReferenceLine, Common.Math.Geometry.PiecewiseLinearPath3).getSegmentAt(0).Direction
-            o = DirectCast(rs.ReferenceLine, Common.Math.Geometry.PiecewiseLinearPath3).Points(0)
+            v = DirectCast(rs.ReferenceLine, UUBase.Common.Math.Geometry.PiecewiseLinearPath3).getSegmentAt(0).Direction
+            o = DirectCast(rs.ReferenceLine, UUBase.Common.Math.Geometry.PiecewiseLinearPath3).Points(0)
         Else
             ' If there is no reference line, try finding the vector of a ring to use as reference instead
             If rs.RingEntities.Count > 0 AndAlso rs.RingEntities(0).Ring.Holes.Count > 0 Then
@@ -194,16 +194,16 @@ Public Module RingsetExtensions
             End If
         End If
 
-        Return New Common.Math.Geometry.Line(o, v)
+        Return New UUBase.Common.Math.Geometry.Line(o, v)
     End Function
 
     <System.Runtime.CompilerServices.Extension()>
-    Public Function CalculateAxisAlignedBoundingBox(rs As RingSet) As Common.Math.Geometry.AxisAlignedBoundingBox3
+    Public Function CalculateAxisAlignedBoundingBox(rs As RingSet) As UUBase.Common.Math.Geometry.AxisAlignedBoundingBox3
         If rs Is Nothing Then
             Return Nothing
         End If
 
-        Dim aabb As New Common.Math.Geometry.AxisAlignedBoundingBox3
+        Dim aabb As New UUBase.Common.Math.Geometry.AxisAlignedBoundingBox3
         For Each re In rs.RingEntities
             ' Entities without a ring are skipped. An empty ring set returns a box that was never
             ' updated.
@@ -217,17 +217,17 @@ Public Module RingsetExtensions
     End Function
 
     <System.Runtime.CompilerServices.Extension()>
-    Public Function GetHolesInBlast(rs As RingSet, blast_id As Integer) As List(Of Common.Core.Hole)
+    Public Function GetHolesInBlast(rs As RingSet, blast_id As Integer) As List(Of UUBase.Common.Core.Hole)
 
         If rs Is Nothing OrElse rs.RingEntities Is Nothing OrElse rs.RingEntities.Count = 0 Then
-            Return New List(Of Common.Core.Hole)
+            Return New List(Of UUBase.Common.Core.Hole)
         End If
 
         ' Only ring holes are searched. Slot holes are not included here, unlike in GetAllCharges.
-        Dim holes As List(Of Common.Core.Hole) = rs.RingEntities.Where(Function(re) re.Ring IsNot Nothing).SelectMany(Function(re) re.Ring.Holes.Where(Function(h) h.isInBlast(blast_id, False))).ToList
+        Dim holes As List(Of UUBase.Common.Core.Hole) = rs.RingEntities.Where(Function(re) re.Ring IsNot Nothing).SelectMany(Function(re) re.Ring.Holes.Where(Function(h) h.isInBlast(blast_id, False))).ToList
 
         If holes Is Nothing OrElse holes.Count = 0 Then
-            Return New List(Of Common.Core.Hole)
+            Return New List(Of UUBase.Common.Core.Hole)
         End If
 
         Return holes
@@ -235,21 +235,21 @@ Public Module RingsetExtensions
     End Function
 
     <System.Runtime.CompilerServices.Extension()>
-    Public Function GetChargesInBlast(rs As RingSet, blast_id As Integer) As List(Of Common.Core.Charge)
+    Public Function GetChargesInBlast(rs As RingSet, blast_id As Integer) As List(Of UUBase.Common.Core.Charge)
 
         If rs Is Nothing OrElse rs.RingEntities Is Nothing OrElse rs.RingEntities.Count = 0 Then
-            Return New List(Of Common.Core.Charge)
+            Return New List(Of UUBase.Common.Core.Charge)
         End If
 
-        Dim holes As List(Of Common.Core.Hole) = GetHolesInBlast(rs, blast_id)
+        Dim holes As List(Of UUBase.Common.Core.Hole) = GetHolesInBlast(rs, blast_id)
 
         If holes Is Nothing OrElse holes.Count = 0 Then
-            Return New List(Of Common.Core.Charge)
+            Return New List(Of UUBase.Common.Core.Charge)
         End If
 
         ' Charges are filtered by blast again, so a hole in the blast contributes only its charges
         ' that belong to that blast.
-        Return holes.SelectMany(Function(h) h.Charges.Where(Function(c) c.isInBlast(blast_id, False))).ToList
+        Return holes.SelectMany(Function(h) h.Charges.Where(Function(c) c.BlastId = blast_id)).ToList
 
     End Function
 
@@ -292,7 +292,7 @@ Public Module RingsetExtensions
         End If
         ' The whole ordering, including the direction, comes from NaturalSortComparer applied to
         ' Id.
-        Return rs.RingEntities.OrderBy(Function(re) re.Id, New Common.Sorting.NaturalSortComparer(ascending)).ToList()
+        Return rs.RingEntities.OrderBy(Function(re) re.Id, New UUBase.Common.Sorting.NaturalSortComparer(ascending)).ToList()
     End Function
 
 
@@ -324,7 +324,7 @@ Public Module RingsetExtensions
         End If
         ' The sort key is recomputed from where the reference line crosses each ring's plane, not
         ' from the stored ReferenceLineParameter. Every ring passed in needs a non-null Ring.
-        Return rings.OrderBy(Function(re As RingEntity) (If(ascending, 1, -1) * DirectCast(rs.ReferenceLine, Common.Math.Geometry.PiecewiseLinearPath3).intersectionParameter(re.Ring.plane))).ToList()
+        Return rings.OrderBy(Function(re As RingEntity) (If(ascending, 1, -1) * DirectCast(rs.ReferenceLine, UUBase.Common.Math.Geometry.PiecewiseLinearPath3).intersectionParameter(re.Ring.plane))).ToList()
     End Function
 
     ''' <summary>
@@ -376,7 +376,7 @@ Public Module RingsetExtensions
     End Function
 
     <System.Runtime.CompilerServices.Extension()>
-    Public Function GetIndex(rs As RingSet, plane As Common.Math.Geometry.Plane3) As Integer
+    Public Function GetIndex(rs As RingSet, plane As UUBase.Common.Math.Geometry.Plane3) As Integer
         ' The plane is checked before the ring set, and every failure raises ArgumentException.
         If plane Is Nothing Then
             Throw New ArgumentException("Aegis.GetIndex(): The plane can not be NULL.")
@@ -392,7 +392,7 @@ Public Module RingsetExtensions
 
         ' The plane is turned into a position along the reference line and then located like a
         ' stored ring parameter.
-        Dim line_param = DirectCast(rs.ReferenceLine, Common.Math.Geometry.PiecewiseLinearPath3).intersectionParameter(plane)
+        Dim line_param = DirectCast(rs.ReferenceLine, UUBase.Common.Math.Geometry.PiecewiseLinearPath3).intersectionParameter(plane)
 
         Return GetIndex(rs, line_param)
     End Function
@@ -401,8 +401,8 @@ Public Module RingsetExtensions
     ''' Gets all holes that does not have charges and all holes that has charges that does not have any priming points
     ''' </summary>
     <System.Runtime.CompilerServices.Extension()>
-    Public Function GetAllUnprimedHoles(rs As RingSet) As List(Of Common.Core.Hole)
-        Dim unprimed_holes As New List(Of Common.Core.Hole)
+    Public Function GetAllUnprimedHoles(rs As RingSet) As List(Of UUBase.Common.Core.Hole)
+        Dim unprimed_holes As New List(Of UUBase.Common.Core.Hole)
 
         If rs Is Nothing Then
             Return unprimed_holes
@@ -436,8 +436,8 @@ Public Module RingsetExtensions
     ''' <param name="rs">The ring set</param>
     ''' <returns>List of charges</returns>
     <System.Runtime.CompilerServices.Extension()>
-    Public Function GetAllCharges(rs As RingSet) As List(Of Common.Core.Charge)
-        Dim charges As New List(Of Common.Core.Charge)
+    Public Function GetAllCharges(rs As RingSet) As List(Of UUBase.Common.Core.Charge)
+        Dim charges As New List(Of UUBase.Common.Core.Charge)
         If rs?.RingEntities Is Nothing Then
             Return charges
         End If

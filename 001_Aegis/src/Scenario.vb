@@ -250,8 +250,8 @@ Partial Public Class Scenario
                     ' An entity whose mesh has no stored results gets an empty results object,
                     ' so it is still converted.
                     Dim evals As BlockModelEvaluation.MeshEvaluationResults = If(e_rent.VolumeMeshEvaluationResults_DEPRECATED Is Nothing, New BlockModelEvaluation.MeshEvaluationResults(), e_rent.VolumeMeshEvaluationResults_DEPRECATED)
-                    Dim resultsObj As MeshResults = New MeshResults(e_rent.VolumeMesh_DEPRECATED, evals)
-                    Dim newRmr As RingMeshResults = New RingMeshResults(e_rent.Ring, e_rent.VolumeMeshColor_DEPRECATED, resultsObj, e_rent.VolumeMesh_DEPRECATED.Visible)
+                    Dim resultsObj As MeshResults = New MeshResults(e_rent.VolumeMesh_DEPRECATED, evals.Volume, evals.Tonnage, evals.Density, evals.Attributes)
+                    Dim newRmr As RingMeshResults = New RingMeshResults(e_rent.Ring, e_rent.VolumeMeshColor_DEPRECATED, New List(Of MeshResults) From {resultsObj}, e_rent.VolumeMesh_DEPRECATED.Visible)
                     meshes.Add(newRmr)
 
                     e_rent.VolumeMesh_DEPRECATED = Nothing

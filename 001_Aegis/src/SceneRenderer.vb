@@ -218,7 +218,7 @@ Public Class SceneRenderer
     Private Function CalculateScale(ByVal aabb As AxisAlignedBoundingBoxF, ByVal bounds As RectangleF) As Single
         ' Degenerate boxes return a neutral scale of 1 instead of dividing by a zero width or
         ' height.
-        If aabb Is Nothing OrElse AxisAlignedBoundingBoxF.isInfinity(aabb) OrElse AxisAlignedBoundingBoxF.isNaN(aabb) OrElse aabb.Height = 0 OrElse aabb.Width = 0 Then
+        If aabb Is Nothing OrElse aabb.isInfinity() OrElse aabb.isNaN() OrElse aabb.Height = 0 OrElse aabb.Width = 0 Then
             Return 1
         End If
 

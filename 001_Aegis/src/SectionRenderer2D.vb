@@ -36,6 +36,24 @@ Public Class SectionRenderer2D
     Protected _gridOverlayRenderer As GridOverlayRenderer
     Protected _pointsProjectionRenderer As PointsProjectionRenderer
 
+    ''' <summary>
+    ''' A renderer of the section of the model by the plane: its frame has x along the plane's u
+    ''' vector, z along its v vector and y off the plane.
+    ''' </summary>
+    Public Sub New(plane As CoordinatePlane3)
+        _plane = plane
+        If plane IsNot Nothing Then
+            _transform = plane.getXZTransform()
+            _inverseTransform = plane.getInverseXZTransform()
+        End If
+        _text = New List(Of Tuple(Of PointF, String))
+        _meshSliceRenderer = New MeshesRenderer() With {.Show = True}
+        _polylinesRenderer = New PolylinesRenderer()
+        _blockModelRenderer = New BlockModelRenderer()
+        _gridOverlayRenderer = New GridOverlayRenderer()
+        _pointsProjectionRenderer = New PointsProjectionRenderer()
+    End Sub
+
     Public Property ShowText As Boolean
     Public Property TextBackgroundTransparent As Boolean
 
@@ -504,7 +522,7 @@ Public Class SectionRenderer2D
             Dim width As Double
             Dim height As Double
 
-            Dim viewBounds As Tuple(Of Point3, Point3) = Point3ListExtensions.boundingBox(_viewQuad)
+            Dim viewBounds As Tuple(Of Point3, Point3) = _viewQuad.boundingBox()
             X = viewBounds.Item1.x * ScaleMultipler
             width = viewBounds.Item2.x * ScaleMultipler - X
             Y = viewBounds.Item1.y * ScaleMultipler
@@ -560,7 +578,7 @@ Public Class SectionRenderer2D
                                 If grid_display_settings.XAxisDisplaySettings.ShowGridLabels Then
                                     ' NoRounding uses Double.ToString, which follows the current
                                     ' culture.
-                                    Dim str As String = If(grid_display_settings.XAxisDisplaySettings.NoRounding, num8.ToString, xRounding.RoundToString(num8, False))
+                                    Dim str As String = If(grid_display_settings.XAxisDisplaySettings.NoRounding, num8.ToString, xRounding.RoundToString(num8, False, Globalization.CultureInfo.CurrentCulture))
                                     If Not String.IsNullOrEmpty(grid_display_settings.XAxisDisplaySettings.LabelPrefix) Then
                                         str = String.Format("{0}{1}", grid_display_settings.XAxisDisplaySettings.LabelPrefix, str)
                                     End If
@@ -604,7 +622,7 @@ Public Class SectionRenderer2D
                                 Dim majorLine2 As PointF() = New PointF() {To2d(New Point3(X / ScaleMultipler, num25 / ScaleMultipler, 0)), To2d(New Point3((X + width) / ScaleMultipler, num25 / ScaleMultipler, 0))}
                                 MyBase._matrix.TransformPoints(majorLine2)
                                 If grid_display_settings.YAxisDisplaySettings.ShowGridLabels Then
-                                    Dim str As String = If(grid_display_settings.YAxisDisplaySettings.NoRounding, num25.ToString, yRounding.RoundToString(num25, False))
+                                    Dim str As String = If(grid_display_settings.YAxisDisplaySettings.NoRounding, num25.ToString, yRounding.RoundToString(num25, False, Globalization.CultureInfo.CurrentCulture))
                                     If Not String.IsNullOrEmpty(grid_display_settings.YAxisDisplaySettings.LabelPrefix) Then
                                         str = String.Format("{0}{1}", grid_display_settings.YAxisDisplaySettings.LabelPrefix, str)
                                     End If

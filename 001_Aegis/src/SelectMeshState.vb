@@ -64,9 +64,9 @@ Public Class SelectMeshState
             If TypeOf mesh Is AegisMesh Then
                 Dim aegMesh As AegisMesh = CType(mesh, AegisMesh)
                 If SelectionSet.Contains(aegMesh) Then
-                    aegMesh.brightness = Intensity.full
+                    aegMesh.brightness = Intensity.Bright
                 Else
-                    aegMesh.brightness = Intensity.lowlight
+                    aegMesh.brightness = Intensity.Dark
                 End If
             End If
         Next
@@ -97,10 +97,10 @@ Public Class SelectMeshState
                 If mesh.Type <> AegisMesh.MeshType.NotDirectlyReferenceable Then
                     If SelectionSet.Contains(mesh) Then
                         SelectionSet.Remove(mesh)
-                        mesh.brightness = Intensity.lowlight
+                        mesh.brightness = Intensity.Dark
                     Else
                         SelectionSet.Add(mesh)
-                        mesh.brightness = Intensity.full
+                        mesh.brightness = Intensity.Bright
                     End If
                 Else
                     ' A click on a non-referenceable mesh is ignored and cannot finish the state.

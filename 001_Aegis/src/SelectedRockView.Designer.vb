@@ -219,7 +219,7 @@ Partial Class SelectedRockView
         Me.dui_sts.Name = "dui_sts"
         Me.dui_sts.NumberOfSignificantDigits = 0
         Me.dui_sts.PushButtonEnabled = True
-        Me.dui_sts.PushButtonImage = Global.Aegis.My.Resources.UI_Img_16.edit_input_box_16x16
+        Me.dui_sts.PushButtonImage = Global.Aegis.My.Resources.Resources.edit_input_box_16x16
         Me.dui_sts.ShowRequiredInputHighlight = True
         Me.dui_sts.TabStop = False
         Me.dui_sts.WidthOfUnitSelector = 54
@@ -250,7 +250,7 @@ Partial Class SelectedRockView
         Me.dui_scs.Name = "dui_scs"
         Me.dui_scs.NumberOfSignificantDigits = 0
         Me.dui_scs.PushButtonEnabled = True
-        Me.dui_scs.PushButtonImage = Global.Aegis.My.Resources.UI_Img_16.edit_input_box_16x16
+        Me.dui_scs.PushButtonImage = Global.Aegis.My.Resources.Resources.edit_input_box_16x16
         Me.dui_scs.ShowRequiredInputHighlight = True
         Me.dui_scs.TabStop = False
         Me.dui_scs.WidthOfUnitSelector = 54

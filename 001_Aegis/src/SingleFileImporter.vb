@@ -8,6 +8,11 @@ Public Class SingleFileImporter
 
     Private CADViewportControl As CADViewportControl
 
+    Public Sub New(filePath As String, fileUnits As Length.Unit, viewport As CADViewportControl)
+        MyBase.New(filePath, fileUnits)
+        CADViewportControl = viewport
+    End Sub
+
 
     Protected Overrides Sub OnDoWork(ByVal e As System.ComponentModel.DoWorkEventArgs)
         MyBase.OnDoWork(e)

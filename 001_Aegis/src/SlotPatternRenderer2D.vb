@@ -24,6 +24,15 @@ Partial Public Class SlotPatternRenderer2D
 
 #End Region
 
+#Region " Constructors "
+
+    Public Sub New(slot_pattern As SlotPattern)
+        Me._slotPattern = slot_pattern
+        Me.CalculateRotatedBounds()
+    End Sub
+
+#End Region
+
 #Region " Properties "
 
     Public Overloads Property HotHole As SlotPatternHole
@@ -169,7 +178,7 @@ Partial Public Class SlotPatternRenderer2D
 
         If matrix Is Nothing OrElse slot_boundry Is Nothing OrElse slot_boundry.Points.Count() < 3 Then Exit Sub
 
-        Dim points As PointF() = slot_boundry.Points
+        Dim points As PointF() = slot_boundry.Points.ToArray()
 
         matrix.TransformPoints(points)
 
@@ -732,10 +741,10 @@ Partial Public Class SlotPatternRenderer2D
         ' Counts vertical-list entries crossing the top or bottom edge of the rotated bounds,
         ' against those crossing the left or right edge; the larger count picks which pair of
         ' view edges gets labels, for both axes.
-        Dim majorLines As Integer = MajorLineList.Where(Function(l) LineSegmentF.Intersection(New LineSegmentF(RotatedBounds(0), RotatedBounds(1)), l.Line) OrElse
-                                                                    LineSegmentF.Intersection(New LineSegmentF(RotatedBounds(2), RotatedBounds(3)), l.Line)).Count()
-        Dim valuesLines As Integer = MajorLineList.Where(Function(l) LineSegmentF.Intersection(New LineSegmentF(RotatedBounds(2), RotatedBounds(1)), l.Line) OrElse
-                                                                     LineSegmentF.Intersection(New LineSegmentF(RotatedBounds(0), RotatedBounds(3)), l.Line)).Count()
+        Dim majorLines As Integer = MajorLineList.Where(Function(l) LineSegmentF.Intersection(New LineSegmentF(RotatedBounds(0), RotatedBounds(1)), l.Line).HasValue OrElse
+                                                                    LineSegmentF.Intersection(New LineSegmentF(RotatedBounds(2), RotatedBounds(3)), l.Line).HasValue).Count()
+        Dim valuesLines As Integer = MajorLineList.Where(Function(l) LineSegmentF.Intersection(New LineSegmentF(RotatedBounds(2), RotatedBounds(1)), l.Line).HasValue OrElse
+                                                                     LineSegmentF.Intersection(New LineSegmentF(RotatedBounds(0), RotatedBounds(3)), l.Line).HasValue).Count()
 
         ' Bx, By, Bz and Bw hold the top-left, top-right, bottom-right and bottom-left corners
         ' of _bounds, without rotation.
@@ -1098,7 +1107,7 @@ Partial Public Class SlotPatternRenderer2D
         ' Holes have already been measured, so a missing boundary only ends the scan early.
         If Me._slotPattern.Boundary Is Nothing Then Exit Sub
 
-        Dim BoundPoints() As PointF = Me._slotPattern.Boundary.Points
+        Dim BoundPoints() As PointF = Me._slotPattern.Boundary.Points.ToArray()
 
         For Each Point In BoundPoints
             Dim RotatedPoint = RotatePoint(Point, -Me.Azimuth - Me.BaseRotation)
@@ -1116,5 +1125,11 @@ Partial Public Class SlotPatternRenderer2D
         Public Property Line As UUBase.Common.Math.Geometry.LineSegmentF
         Public Property Value As Single
         Public Property IsMajorGrid As Boolean
+
+        Public Sub New(line As UUBase.Common.Math.Geometry.LineSegmentF, value As Single, is_major_grid As Boolean)
+            Me.Line = line
+            Me.Value = value
+            Me.IsMajorGrid = is_major_grid
+        End Sub
     End Class
 End Class

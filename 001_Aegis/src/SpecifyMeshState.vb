@@ -28,12 +28,12 @@ Public Class SpecifyMeshState
             If TypeOf m Is AegisMesh Then
                 Dim mesh As AegisMesh = m
                 If mesh.Type = meshType Then
-                    mesh.brightness = Intensity.High
+                    mesh.brightness = Intensity.Bright
                 Else
                     If mesh.Type = AegisMesh.MeshType.Unspecified Then
-                        mesh.brightness = Intensity.Disabled
+                        mesh.brightness = Intensity.Dark
                     Else
-                        mesh.brightness = Intensity.Disabled
+                        mesh.brightness = Intensity.Dark
                     End If
                 End If
             End If
@@ -66,10 +66,10 @@ Public Class SpecifyMeshState
                 ' another type is left unchanged.
                 If mesh.Type = meshType Then
                     mesh.Type = AegisMesh.MeshType.Unspecified
-                    mesh.brightness = Intensity.Disabled
+                    mesh.brightness = Intensity.Dark
                 ElseIf mesh.Type = AegisMesh.MeshType.Unspecified Then
                     mesh.Type = meshType
-                    mesh.brightness = Intensity.High
+                    mesh.brightness = Intensity.Bright
                 End If
             End If
         ElseIf selectedEntites.Count > 1 Then

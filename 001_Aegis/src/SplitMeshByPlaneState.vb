@@ -56,7 +56,7 @@ Public Class SplitMeshByPlaneState
 
         ' Meshes stay dimmed while the state runs. endState restores full brightness.
         For Each mesh In GlobalSettings.ActiveProject.CADMeshes
-            mesh.brightness = Intensity.Dimmed
+            mesh.brightness = Intensity.Dark
         Next
     End Sub
 
@@ -75,7 +75,7 @@ Public Class SplitMeshByPlaneState
 
 
         For Each mesh In GlobalSettings.ActiveProject.CADMeshes
-            mesh.brightness = Intensity.FullBrightness
+            mesh.brightness = Intensity.Normal
         Next
 
 

@@ -1,6 +1,8 @@
 Public Class StateManager
     Private state As UIState
     Private viewport As UU_CAD.CADViewportControl
+    Private _globalSettings As GlobalSettings
+    Private _parentForm As IParentForm
 
     Private allStates As List(Of UIState)
 
@@ -36,12 +38,14 @@ Public Class StateManager
             End If
         Next
 
+        state.Manager = Me
         state.BindButtonToState(btn, canStayActive)
 
         allStates.Add(state)
     End Sub
 
     Friend Sub attachSubBtn(ByVal state As UIState, ByVal btn As DevComponents.DotNetBar.ButtonItem)
+        state.Manager = Me
         state.bindSubButtonToState(btn)
 
         ' Sub-buttons may be attached repeatedly for one state; it is listed once.
@@ -80,6 +84,7 @@ Public Class StateManager
         state = s
 
         If state IsNot Nothing Then
+            state.Manager = Me
             state.hasFocus(True)
             state.beginState()
         Else
@@ -104,4 +109,82 @@ Public Class StateManager
         Me.viewport = viewport
         allStates = New List(Of UIState)
     End Sub
+
+    ''' <summary>The manager of the main window's viewport: its states reach the settings and the window through it.</summary>
+    Public Sub New(ByVal viewport As UU_CAD.CADViewportControl, ByVal globalSettings As GlobalSettings, ByVal parentForm As IParentForm)
+        Me.New(viewport)
+        _globalSettings = globalSettings
+        _parentForm = parentForm
+    End Sub
+
+    Friend ReadOnly Property ViewportControl As UU_CAD.CADViewportControl
+        Get
+            Return Me.viewport
+        End Get
+    End Property
+
+    Friend ReadOnly Property GlobalSettings As GlobalSettings
+        Get
+            Return _globalSettings
+        End Get
+    End Property
+
+    Friend ReadOnly Property ParentForm As IParentForm
+        Get
+            Return _parentForm
+        End Get
+    End Property
+
+#Region "The names the callers use"
+    Friend Sub AddState(ByVal state As UIState, ByVal btn As DevComponents.DotNetBar.ButtonItem)
+        attach(state, btn)
+    End Sub
+
+    Friend Sub AddMenuItemState(ByVal state As UIState, ByVal btn As DevComponents.DotNetBar.ButtonItem)
+        attachSubBtn(state, btn)
+    End Sub
+
+    Friend Sub SetState(ByVal s As UIState)
+        execute(s)
+    End Sub
+
+    Friend Sub ChangeState(ByVal s As UIState)
+        execute(s)
+    End Sub
+
+    Friend Sub BeginState(ByVal s As UIState)
+        execute(s)
+    End Sub
+
+    Friend Sub BeginEvent(ByVal s As UIState)
+        execute(s)
+    End Sub
+
+    Friend Sub push(ByVal s As UIState)
+        execute(s)
+    End Sub
+
+    Friend Sub PushState(ByVal s As UIState)
+        execute(s)
+    End Sub
+
+    Friend Sub PopState(ByVal s As UIState)
+        cancelCurrentlyActiveState(s)
+    End Sub
+
+    Friend Function GetCurrentState() As UIState
+        Return state
+    End Function
+
+    ''' <summary>The child form active in the main window, if any.</summary>
+    Friend Function getActiveMDIChildForm() As Form
+        Return TryCast(_parentForm, Form)?.ActiveMdiChild
+    End Function
+
+    Friend Sub CloseParentForm(ByVal form As Form)
+        If form IsNot Nothing Then
+            form.Close()
+        End If
+    End Sub
+#End Region
 End Class

@@ -50,7 +50,7 @@ Public Class ExportMeshState
         ' Marking is inverted: every mesh starts SELECTED and a chosen mesh turns DISABLED, so
         ' picked meshes stand out by dimming.
         For Each mesh In GlobalSettings.ActiveProject.CADMeshes
-            mesh.brightness = UU_CAD.Intensity.SELECTED
+            mesh.brightness = UU_CAD.Intensity.Normal
         Next
     End Sub
 
@@ -73,10 +73,10 @@ Public Class ExportMeshState
                 If SelectionSet.Contains(bh) Then
                     SelectionSet.Remove(bh)
 
-                    bh.brightness = UU_CAD.Intensity.SELECTED
+                    bh.brightness = UU_CAD.Intensity.Normal
                 Else
                     SelectionSet.Add(bh)
-                    bh.brightness = UU_CAD.Intensity.DISABLED
+                    bh.brightness = UU_CAD.Intensity.Dark
                 End If
             End If
 
@@ -118,7 +118,7 @@ Public Class ExportMeshState
         Finally
             ' Every mesh goes back to VISIBLE, whether or not it was picked.
             For Each mesh In GlobalSettings.ActiveProject.CADMeshes
-                mesh.brightness = UU_CAD.Intensity.VISIBLE
+                mesh.brightness = UU_CAD.Intensity.Normal
             Next
 
             avmi.SelectionMode = False
@@ -156,7 +156,7 @@ Public Class NewPolylineFromElevationState
 
         ' setView continues in beginState_2 through the callback, so the steps run in the
         ' order beginState, beginState_2, beginState_3, defineLine.
-        avmi.setView(UU_CAD.CADViewportControl.ViewTypeEnum.TOP_VIEW, AddressOf beginState_2)
+        avmi.setView(UU_CAD.CADViewportControl.ViewTypeEnum.Top, AddressOf beginState_2)
     End Sub
 
     Public Overrides Sub endState()
@@ -183,7 +183,7 @@ Public Class NewPolylineFromElevationState
             Return
         End If
 
-        avmi().setView(UU_CAD.CADViewportControl.ViewTypeEnum.FRONT_VIEW, Nothing)
+        avmi().setView(UU_CAD.CADViewportControl.ViewTypeEnum.North, Nothing)
 
         ' Only the origin moves to the picked point; the u and v axes are kept from the
         ' current working plane.

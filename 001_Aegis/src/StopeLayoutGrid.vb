@@ -543,7 +543,7 @@ Public Class StopeLayoutGrid
     End Sub
 
     Private Sub ShowStopeLayoutHelp(a As Object, b As EventArgs) Handles btn_help.Click
-        AegisHelp.ShowHelpTopicByID(Aegis.TopicIds.HelpTopicIds.IDH_TOPIC_STOPE_LAYOUT_TABLE)
+        AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_STOPE_LAYOUT_TABLE)
     End Sub
 
     ''' <summary>

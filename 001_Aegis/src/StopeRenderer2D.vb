@@ -116,6 +116,19 @@ Partial Public Class StopeRenderer2D
 
 #End Region ' Fields
 
+#Region "Constructors"
+    ''' <summary>
+    '''     A renderer of the rings in the section of the plane.
+    ''' </summary>
+    Public Sub New(plane As CoordinatePlane3, rings As IEnumerable(Of RingEntity))
+        MyBase.New(plane)
+        _holeIntersectionsToSelect = New List(Of Tuple(Of PointF, Single))()
+        _referenceLinesUsedToCalculateCenter = New List(Of AegisPath)()
+        _segments = New List(Of Tuple(Of LineSegmentF, RingStatus))()
+        Me.Rings = rings
+    End Sub
+#End Region ' Constructors
+
 #Region "Properties"
     ''' <summary>
     '''     This point represents the center and basis of the rotation, scaling, and dimensioning for the ring
@@ -800,7 +813,7 @@ Partial Public Class StopeRenderer2D
             ' Each crossing of the hole's polyline with the plane adds one entry. A hole that
             ' crosses several times appears several times in both lists.
             Dim p = Intersections.PolylineIntersectionPoints(drillPlane, hole.Polyline)
-            For Each point In p
+            For Each point As Point3 In p
                 Dim holeAtIntersection As Charge = hole.GetChargeAtPoint(point, False)
                 Dim ppp = To2d(point)
                 For Each charge In hole.Charges
@@ -857,7 +870,7 @@ Partial Public Class StopeRenderer2D
             ' The status has a fixed precedence: surveyed beats edited, and edited beats
             ' automatic. A ring that is both edited and surveyed is styled as surveyed.
             Dim state As RingStatus = RingStatus.Automatic
-            If ring.EditState <> RingEditState.Automatic Then
+            If ring.EditState <> RingEntity.EditStates.Unedited Then
                 state = RingStatus.Edited
             End If
             If ring.ContainsSurveyedHoles Then
@@ -868,7 +881,8 @@ Partial Public Class StopeRenderer2D
             If _segmentsBounds Is Nothing Then
                 _segmentsBounds = New AxisAlignedBoundingBoxF()
             End If
-            _segmentsBounds.Update(s)
+            _segmentsBounds.Update(s.P1)
+            _segmentsBounds.Update(s.P2)
 
 
             If (ShowRingIdSettings <> TableSortOptions.RingNamePositionFilter.NotShown) Then
@@ -1102,13 +1116,13 @@ Partial Public Class StopeRenderer2D
 
             ' With an explosive colour the marker is filled; otherwise it is drawn as an outline
             ' in the pen colour. In icon mode a hole without a mapped icon draws nothing.
-            If HoleMarkerDisplayType = HoleMarkerType.Markers Then
+            If HoleMarkerDisplayType = HoleMarkerType.Circles Then
                 FillHoleMarker(g, explosiveColor, center.X, center.Y, radius)
             ElseIf HoleMarkerDisplayType = HoleMarkerType.ExplosiveIcons AndAlso holeIcon IsNot Nothing Then
                 holeIcon.Draw(g, center, explosiveColor, diameter)
             End If
         Else
-            If HoleMarkerDisplayType = HoleMarkerType.Markers Then
+            If HoleMarkerDisplayType = HoleMarkerType.Circles Then
                 DrawRingMarker(g, markerPen, center.X, center.Y, radius)
             ElseIf HoleMarkerDisplayType = HoleMarkerType.ExplosiveIcons AndAlso holeIcon IsNot Nothing Then
                 holeIcon.Draw(g, center, markerPen.Color, diameter)
@@ -1142,13 +1156,13 @@ Partial Public Class StopeRenderer2D
                     ' Loaded holes are filled and unloaded ones are outlined, both in
                     ' SlicedHoleColor.
                     If holecontainer.Loaded Then
-                        If HoleMarkerDisplayType = HoleMarkerType.Markers Then
+                        If HoleMarkerDisplayType = HoleMarkerType.Circles Then
                             g.FillEllipse(surveyedBrush, segPoint(0).X - radius, segPoint(0).Y - radius, 2 * radius, 2 * radius)
                         ElseIf HoleMarkerDisplayType = HoleMarkerType.ExplosiveIcons AndAlso holeIcon IsNot Nothing Then
                             holeIcon.Draw(g, segPoint(0), surveyedBrush.Color, diameter)
                         End If
                     Else
-                        If HoleMarkerDisplayType = HoleMarkerType.Markers Then
+                        If HoleMarkerDisplayType = HoleMarkerType.Circles Then
                             DrawRingMarker(g, surveyedPen, segPoint(0).X, segPoint(0).Y, radius)
                         ElseIf HoleMarkerDisplayType = HoleMarkerType.ExplosiveIcons AndAlso holeIcon IsNot Nothing Then
                             holeIcon.Draw(g, segPoint(0), surveyedPen.Color, diameter)
@@ -1221,7 +1235,7 @@ Partial Public Class StopeRenderer2D
                 ' The points are cloned because TransformPoints overwrites its array in place.
                 ' Without the clone, the stored model-space outline would become screen
                 ' coordinates and be transformed again on the next paint.
-                Dim outline = CType(pathF.Points.Clone(), PointF())
+                Dim outline = pathF.Points.ToArray()
                 m.TransformPoints(outline)
 
                 g.DrawSafePolygon(surveyedPen, outline)
@@ -1268,7 +1282,7 @@ Partial Public Class StopeRenderer2D
         Dim lineThickness As Single
         For Each segmentTuple In segments
             Dim segment As LineSegmentF = segmentTuple.Item1
-            If settings.StyleRingMarker = RingMarkerLineDisplaySettings.StyleRingMarkers.[Default] Then
+            If settings.StyleRingMarker = RingMarkerLineDisplaySettings.StyleRingMarkers.DefaultOption Then
                 lineColor = settings.DefaultRingStyle.Color
                 lineStyle = settings.DefaultRingStyle.DashStyle
                 lineThickness = settings.DefaultRingStyle.Thickness
@@ -1693,7 +1707,7 @@ Partial Public Class StopeRenderer2D
         ' The box is anchored at the midpoint of the placement boundary's first and last points.
         ' It is moved DrillPivotPlaneDistance along the ring normal and offset by the height
         ' within the view.
-        Dim collarBoundary = pathbounds.Item1.midpoint(pathbounds.Item2) + DrillPivotPlaneDistance * ring.Ring.plane.normal + height * j
+        Dim collarBoundary = Point3.midpoint(pathbounds.Item1, pathbounds.Item2) + DrillPivotPlaneDistance * ring.Ring.plane.normal + height * j
         Dim origin = collarBoundary + length * up
         Dim collar = origin - height * j
         Dim toe = collar - length * up
@@ -1874,7 +1888,7 @@ Partial Public Class StopeRenderer2D
                 If plane3DResults.Count <> 0 AndAlso Not ring.Ring.plane.IsParallelTo(_plane) Then
 
                     Dim textResults As List(Of LineSegment) = Nothing
-                    If _dimensionCalculator.Source = PlanViewDimension.eDimensionSource.HoleCollarAndReferenceLine AndAlso _dimensionCalculator.MeasurementFromReferenceLine = PlanViewDimension.eDimensionMeasurementFromReferenceLine.Perpendicular Then
+                    If _dimensionCalculator.Source = PlanViewDimension.eDimensionSource.HoleCollarAndReferenceLine AndAlso _dimensionCalculator.MeasurementFromReferenceLine = PlanViewDimension.eDimensionMeasurementFromReferenceLine.Cumulative Then
                         textResults = DimensionCalculator.ResultsForText(ring)
                     End If
 
@@ -2113,7 +2127,7 @@ Partial Public Class StopeRenderer2D
 
             For Each hole In ring.Ring.Holes
                 Dim points = Intersections.PolylineIntersectionPoints(_plane, hole.Polyline)
-                For Each point In points
+                For Each point As Point3 In points
                     ' Adjacent crossings carry no charge, so their icon falls back to the empty
                     ' mapping.
                     _adjacentHoleIntersections.Add(New HoleContainer(hole, To2d(point), Nothing))
@@ -2358,6 +2372,14 @@ Partial Public Class StopeRenderer2D
     ''' </summary>
     Protected Partial Class HoleContainer
 
+        ''' <summary>A hole's point in the view; it is loaded there when a charge is given.</summary>
+        Public Sub New(hole As Hole, point As PointF, charge_at_intersection As Charge)
+            Me.Hole = hole
+            Me.Point = point
+            Me.ChargeAtIntersection = charge_at_intersection
+            Me.Loaded = charge_at_intersection IsNot Nothing
+        End Sub
+
         Public Property Hole As Hole
 
         Public Property Point As PointF
@@ -2404,3 +2426,13 @@ Partial Public Class StopeRenderer2D
     End Enum
 
 End Class
+
+''' <summary>
+''' How a ring's marker line is styled: a ring the generator drilled, a ring edited by hand, or a
+''' ring with surveyed holes.
+''' </summary>
+Public Enum RingStatus
+    Automatic
+    Edited
+    Surveyed
+End Enum

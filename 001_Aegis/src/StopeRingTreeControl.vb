@@ -163,7 +163,7 @@ Public Class StopeRingTreeControl
     ''' <summary>
     ''' Runs the cascade and raises SelectedItemsChanged only once per outer check change.
     ''' </summary>
-    Private Sub TreeWithCheckBoxes_AfterCheckNode(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
+    Private Sub TreeWithCheckBoxes_AfterCheckNode(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles Me.AfterCheck
         If Not adjusting Then
             Try
                 adjusting = True

@@ -58,7 +58,7 @@ Partial Class StopeSectionControl2
         'addPlaneButton
         '
         Me.addPlaneButton.Enabled = False
-        Me.addPlaneButton.Image = My.Resources.PNG.plane_add_16x16
+        Me.addPlaneButton.Image = My.Resources.Resources.plane_add_16x16
         Me.addPlaneButton.ItemAlignment = DevComponents.DotNetBar.eItemAlignment.Far
         Me.addPlaneButton.Name = "addPlaneButton"
         Me.SuperTooltip1.SetSuperTooltip(Me.addPlaneButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("addPlaneButton.SuperTooltip.HeaderText"), resources.GetString("addPlaneButton.SuperTooltip.BodyText"), resources.GetString("addPlaneButton.SuperTooltip.FooterText"), CType(resources.GetObject("addPlaneButton.SuperTooltip.Image"), System.Drawing.Image), CType(resources.GetObject("addPlaneButton.SuperTooltip.Image1"), System.Drawing.Image), CType(resources.GetObject("addPlaneButton.SuperTooltip.Color"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("addPlaneButton.SuperTooltip.Sized"), Boolean), CType(resources.GetObject("addPlaneButton.SuperTooltip.MouseOnToolTip"), Boolean), CType(resources.GetObject("addPlaneButton.SuperTooltip.CustomSize"), System.Drawing.Size)))
@@ -67,19 +67,19 @@ Partial Class StopeSectionControl2
         'showPlaneButton
         '
         Me.showPlaneButton.AutoCheckOnClick = True
-        Me.showPlaneButton.Image = My.Resources.PNG.plane_16x16
+        Me.showPlaneButton.Image = My.Resources.Resources.plane_16x16
         Me.showPlaneButton.ItemAlignment = DevComponents.DotNetBar.eItemAlignment.Far
         Me.showPlaneButton.Name = "showPlaneButton"
-        Me.SuperTooltip1.SetSuperTooltip(Me.showPlaneButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("showPlaneButton.SuperTooltip.HeaderText"), resources.GetString("showPlaneButton.SuperTooltip.BodyText"), resources.GetString("showPlaneButton.SuperTooltip.FooterText"), My.Resources.PNG.plane_32x32, CType(resources.GetObject("showPlaneButton.SuperTooltip.Image1"), System.Drawing.Image), CType(resources.GetObject("showPlaneButton.SuperTooltip.Color"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("showPlaneButton.SuperTooltip.Sized"), Boolean), CType(resources.GetObject("showPlaneButton.SuperTooltip.MouseOnToolTip"), Boolean), CType(resources.GetObject("showPlaneButton.SuperTooltip.CustomSize"), System.Drawing.Size)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.showPlaneButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("showPlaneButton.SuperTooltip.HeaderText"), resources.GetString("showPlaneButton.SuperTooltip.BodyText"), resources.GetString("showPlaneButton.SuperTooltip.FooterText"), My.Resources.Resources.plane_32x32, CType(resources.GetObject("showPlaneButton.SuperTooltip.Image1"), System.Drawing.Image), CType(resources.GetObject("showPlaneButton.SuperTooltip.Color"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("showPlaneButton.SuperTooltip.Sized"), Boolean), CType(resources.GetObject("showPlaneButton.SuperTooltip.MouseOnToolTip"), Boolean), CType(resources.GetObject("showPlaneButton.SuperTooltip.CustomSize"), System.Drawing.Size)))
         resources.ApplyResources(Me.showPlaneButton, "showPlaneButton")
         '
         'measureButton
         '
         Me.measureButton.AutoCheckOnClick = True
-        Me.measureButton.Image = My.Resources.PNG.tool_ruler_16x16
+        Me.measureButton.Image = My.Resources.Resources.tool_ruler_16x16
         Me.measureButton.ItemAlignment = DevComponents.DotNetBar.eItemAlignment.Far
         Me.measureButton.Name = "measureButton"
-        Me.SuperTooltip1.SetSuperTooltip(Me.measureButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("measureButton.SuperTooltip.HeaderText"), resources.GetString("measureButton.SuperTooltip.BodyText"), resources.GetString("measureButton.SuperTooltip.FooterText"), My.Resources.PNG.tool_ruler_32x32, CType(resources.GetObject("measureButton.SuperTooltip.Image1"), System.Drawing.Image), CType(resources.GetObject("measureButton.SuperTooltip.Color"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("measureButton.SuperTooltip.Sized"), Boolean), CType(resources.GetObject("measureButton.SuperTooltip.MouseOnToolTip"), Boolean), CType(resources.GetObject("measureButton.SuperTooltip.CustomSize"), System.Drawing.Size)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.measureButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("measureButton.SuperTooltip.HeaderText"), resources.GetString("measureButton.SuperTooltip.BodyText"), resources.GetString("measureButton.SuperTooltip.FooterText"), My.Resources.Resources.tool_ruler_32x32, CType(resources.GetObject("measureButton.SuperTooltip.Image1"), System.Drawing.Image), CType(resources.GetObject("measureButton.SuperTooltip.Color"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("measureButton.SuperTooltip.Sized"), Boolean), CType(resources.GetObject("measureButton.SuperTooltip.MouseOnToolTip"), Boolean), CType(resources.GetObject("measureButton.SuperTooltip.CustomSize"), System.Drawing.Size)))
         resources.ApplyResources(Me.measureButton, "measureButton")
         '
         'SectionSlider

@@ -27,6 +27,10 @@ Public MustInherit Class StopeSectionControl2
     Private Const SHOW_HUD_BUTTON_PROPERTY_IDENTIFIER As String = "_HUD_VISIBLE"
     Private Const SHOW_SCALE_VISIBLE_PROPERTY_IDENTIFIER As String = "_SCALE_VISIBLE"
     Private Const SHOW_DISPLAY_PLANE_BUTTON_PROPERTY_IDENTIFIER As String = "_PLANE_VISIBLE"
+    ''' <summary>A StringMap key: the control's Name followed by one of the suffixes above.</summary>
+    Private Const Const_VISIBLE_FORMAT_STR As String = "{0}{1}"
+    ''' <summary>A value followed by its unit.</summary>
+    Private Const Const_STRING_PATTERN As String = "{0} {1}"
 
     Private _sectionRenderer As SectionRenderer2D
     Private _stopeMesh As CADMesh

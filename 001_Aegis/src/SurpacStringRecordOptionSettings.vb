@@ -9,6 +9,13 @@ Partial Public Class SurpacStringRecordOptionSettings
     ''' form is shown.
     ''' </summary>
     Private SurpacStringRecordOptionSettingsController As SurpacStringRecordOptionSettingsController
+
+    Public Sub New(globalSettings As GlobalSettings, options As AvailableSurpacStringRecordOptions)
+        InitializeComponent()
+        _global = globalSettings
+        SurpacStringRecordOptionSettingsController = New SurpacStringRecordOptionSettingsController(options, StringRecordDescriptionsGrid, StringNumberTextbox)
+        InitializeApplicationVariables()
+    End Sub
     Private Sub Cancel_Button_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Cancel_Button.Click
         ' Setting Cancel before Close makes OnFormClosing skip the save.
         Me.DialogResult = Windows.Forms.DialogResult.Cancel

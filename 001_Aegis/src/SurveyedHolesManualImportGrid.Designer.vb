@@ -75,7 +75,7 @@ Partial Class SurveyedHolesManualImportGrid
         '
         resources.ApplyResources(Me.btn_settings, "btn_settings")
         Me.btn_settings.AutoExpandOnClick = True
-        Me.btn_settings.Image = My.Resources.images.settings_options_16x16
+        Me.btn_settings.Image = My.Resources.Resources.settings_options_16x16
         Me.btn_settings.Name = "btn_settings"
         Me.btn_settings.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.LabelItem2, Me.btn_trailing_zeros, Me.LabelItem1, Me.btn_units_project, Me.btn_units_metric, Me.btn_units_imperial, Me.btn_grid_settings})
         '
@@ -133,7 +133,7 @@ Partial Class SurveyedHolesManualImportGrid
         '
         resources.ApplyResources(Me.btn_grid_settings, "btn_grid_settings")
         Me.btn_grid_settings.BeginGroup = True
-        Me.btn_grid_settings.Image = My.Resources.images.settings_options_16x16
+        Me.btn_grid_settings.Image = My.Resources.Resources.settings_options_16x16
         Me.btn_grid_settings.Name = "btn_grid_settings"
         '
         'btn_copy

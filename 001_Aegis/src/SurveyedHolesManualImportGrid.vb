@@ -173,7 +173,7 @@ Public Class SurveyedHolesManualImportGrid
         With AwesomeSupergrid1.PrimaryGrid.DefaultVisualStyles.HeaderStyles.Default
             .Background.Color1 = Color.White
             .TextColor = Color.Black
-            .Image = My.Resources.images.info_32x32
+            .Image = My.Resources.Resources.info_32x32
             .ImageAlignment = Style.Alignment.TopRight
             .ImagePadding.Left = 25
         End With
@@ -184,7 +184,7 @@ Public Class SurveyedHolesManualImportGrid
         End With
         With AwesomeSupergrid1.PrimaryGrid.DefaultVisualStyles.FooterStyles.Default
             .Background.Color1 = Color.White
-            .Image = My.Resources.images.warning_32x32
+            .Image = My.Resources.Resources.warning_32x32
             .ImageAlignment = Style.Alignment.TopRight
             .ImagePadding.Left = 25
         End With

@@ -134,7 +134,7 @@ Public Class SurveyedHolesManualImportGridSettings
         Dim return_val As New SurveyedHolesManualImportGridSettings()
         return_val.NumDecimalDigits = 1
         return_val.ShowTrailingZeros = True
-        return_val.Units = CalteNor.AwesomeGridEnumerations.GridUnits.decimals
+        return_val.Units = CalteNor.AwesomeGridEnumerations.GridUnits.Project
         ' Replaces the lazily created threshold object with the thresholds' own defaults.
         return_val.ErrorThresholdSettings = SurveyedHoleImportGridErrorThreshholdSettings.DefaultValue()
 

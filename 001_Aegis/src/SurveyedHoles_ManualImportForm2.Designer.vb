@@ -177,7 +177,7 @@ Partial Class SurveyedHoles_ManualImportForm2
         Me.ComboBoxExStope.FormattingEnabled = True
         Me.ComboBoxExStope.Name = "ComboBoxExStope"
         Me.ComboBoxExStope.Style = DevComponents.DotNetBar.eDotNetBarStyle.Office2010
-        Me.SuperTooltip1.SetSuperTooltip(Me.ComboBoxExStope, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ComboBoxExStope.SuperTooltip"), resources.GetString("ComboBoxExStope.SuperTooltip1"), resources.GetString("ComboBoxExStope.SuperTooltip2"), My.Resources.az.ringset_32x32, CType(resources.GetObject("ComboBoxExStope.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ComboBoxExStope.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ComboBoxExStope, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ComboBoxExStope.SuperTooltip"), resources.GetString("ComboBoxExStope.SuperTooltip1"), resources.GetString("ComboBoxExStope.SuperTooltip2"), My.Resources.Resources.ringset_32x32, CType(resources.GetObject("ComboBoxExStope.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ComboBoxExStope.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'ComboBoxExScenario
         '
@@ -188,45 +188,45 @@ Partial Class SurveyedHoles_ManualImportForm2
         Me.ComboBoxExScenario.FormattingEnabled = True
         Me.ComboBoxExScenario.Name = "ComboBoxExScenario"
         Me.ComboBoxExScenario.Style = DevComponents.DotNetBar.eDotNetBarStyle.Office2010
-        Me.SuperTooltip1.SetSuperTooltip(Me.ComboBoxExScenario, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ComboBoxExScenario.SuperTooltip"), resources.GetString("ComboBoxExScenario.SuperTooltip1"), resources.GetString("ComboBoxExScenario.SuperTooltip2"), My.Resources.az.scenario_32x32, CType(resources.GetObject("ComboBoxExScenario.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ComboBoxExScenario.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ComboBoxExScenario, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ComboBoxExScenario.SuperTooltip"), resources.GetString("ComboBoxExScenario.SuperTooltip1"), resources.GetString("ComboBoxExScenario.SuperTooltip2"), My.Resources.Resources.scenario_32x32, CType(resources.GetObject("ComboBoxExScenario.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ComboBoxExScenario.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'ButtonRingViewPlanned
         '
         resources.ApplyResources(Me.ButtonRingViewPlanned, "ButtonRingViewPlanned")
         Me.ButtonRingViewPlanned.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.ButtonRingViewPlanned.Image = My.Resources.az.planned_hole_color_32x32
+        Me.ButtonRingViewPlanned.Image = My.Resources.Resources.planned_hole_color_32x32
         Me.ButtonRingViewPlanned.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.ButtonRingViewPlanned.Name = "ButtonRingViewPlanned"
         Me.ButtonRingViewPlanned.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.ButtonRingViewPlanned, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonRingViewPlanned.SuperTooltip"), resources.GetString("ButtonRingViewPlanned.SuperTooltip1"), resources.GetString("ButtonRingViewPlanned.SuperTooltip2"), My.Resources.az.planned_hole_color_32x32, CType(resources.GetObject("ButtonRingViewPlanned.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonRingViewPlanned.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ButtonRingViewPlanned, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonRingViewPlanned.SuperTooltip"), resources.GetString("ButtonRingViewPlanned.SuperTooltip1"), resources.GetString("ButtonRingViewPlanned.SuperTooltip2"), My.Resources.Resources.planned_hole_color_32x32, CType(resources.GetObject("ButtonRingViewPlanned.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonRingViewPlanned.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'ButtonRingViewSurveyed
         '
         resources.ApplyResources(Me.ButtonRingViewSurveyed, "ButtonRingViewSurveyed")
         Me.ButtonRingViewSurveyed.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.ButtonRingViewSurveyed.Image = My.Resources.az.survey_hole_color_32x32
+        Me.ButtonRingViewSurveyed.Image = My.Resources.Resources.survey_hole_color_32x32
         Me.ButtonRingViewSurveyed.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.ButtonRingViewSurveyed.Name = "ButtonRingViewSurveyed"
         Me.ButtonRingViewSurveyed.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.ButtonRingViewSurveyed, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonRingViewSurveyed.SuperTooltip"), resources.GetString("ButtonRingViewSurveyed.SuperTooltip1"), resources.GetString("ButtonRingViewSurveyed.SuperTooltip2"), My.Resources.az.survey_hole_color_32x32, CType(resources.GetObject("ButtonRingViewSurveyed.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonRingViewSurveyed.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ButtonRingViewSurveyed, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonRingViewSurveyed.SuperTooltip"), resources.GetString("ButtonRingViewSurveyed.SuperTooltip1"), resources.GetString("ButtonRingViewSurveyed.SuperTooltip2"), My.Resources.Resources.survey_hole_color_32x32, CType(resources.GetObject("ButtonRingViewSurveyed.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonRingViewSurveyed.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'ButtonPlannedOverlay
         '
         resources.ApplyResources(Me.ButtonPlannedOverlay, "ButtonPlannedOverlay")
         Me.ButtonPlannedOverlay.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.ButtonPlannedOverlay.Checked = True
-        Me.ButtonPlannedOverlay.Image = My.Resources.az.overlay_holes_32x32
+        Me.ButtonPlannedOverlay.Image = My.Resources.Resources.overlay_holes_32x32
         Me.ButtonPlannedOverlay.ImageFixedSize = New System.Drawing.Size(32, 32)
         Me.ButtonPlannedOverlay.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.ButtonPlannedOverlay.Name = "ButtonPlannedOverlay"
         Me.ButtonPlannedOverlay.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ButtonPlannedOverlaySettings})
         Me.ButtonPlannedOverlay.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.ButtonPlannedOverlay, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonPlannedOverlay.SuperTooltip"), resources.GetString("ButtonPlannedOverlay.SuperTooltip1"), resources.GetString("ButtonPlannedOverlay.SuperTooltip2"), My.Resources.az.overlay_holes_32x32, CType(resources.GetObject("ButtonPlannedOverlay.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonPlannedOverlay.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ButtonPlannedOverlay, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonPlannedOverlay.SuperTooltip"), resources.GetString("ButtonPlannedOverlay.SuperTooltip1"), resources.GetString("ButtonPlannedOverlay.SuperTooltip2"), My.Resources.Resources.overlay_holes_32x32, CType(resources.GetObject("ButtonPlannedOverlay.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonPlannedOverlay.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'ButtonPlannedOverlaySettings
         '
         resources.ApplyResources(Me.ButtonPlannedOverlaySettings, "ButtonPlannedOverlaySettings")
-        Me.ButtonPlannedOverlaySettings.Image = My.Resources.az.settings_options_16x16
+        Me.ButtonPlannedOverlaySettings.Image = My.Resources.Resources.settings_options_16x16
         Me.ButtonPlannedOverlaySettings.Name = "ButtonPlannedOverlaySettings"
         Me.SuperTooltip1.SetSuperTooltip(Me.ButtonPlannedOverlaySettings, CType(resources.GetObject("ButtonPlannedOverlaySettings.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
         '
@@ -235,22 +235,22 @@ Partial Class SurveyedHoles_ManualImportForm2
         resources.ApplyResources(Me.PlannedHoleColorPicker, "PlannedHoleColorPicker")
         Me.PlannedHoleColorPicker.AutoExpandOnClick = True
         Me.PlannedHoleColorPicker.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.PlannedHoleColorPicker.Image = My.Resources.az.planned_hole_color_3D_32x32
+        Me.PlannedHoleColorPicker.Image = My.Resources.Resources.planned_hole_color_3D_32x32
         Me.PlannedHoleColorPicker.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.PlannedHoleColorPicker.Name = "PlannedHoleColorPicker"
         Me.PlannedHoleColorPicker.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.PlannedHoleColorPicker, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("PlannedHoleColorPicker.SuperTooltip"), resources.GetString("PlannedHoleColorPicker.SuperTooltip1"), resources.GetString("PlannedHoleColorPicker.SuperTooltip2"), My.Resources.az.planned_hole_color_3D_32x32, CType(resources.GetObject("PlannedHoleColorPicker.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("PlannedHoleColorPicker.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.PlannedHoleColorPicker, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("PlannedHoleColorPicker.SuperTooltip"), resources.GetString("PlannedHoleColorPicker.SuperTooltip1"), resources.GetString("PlannedHoleColorPicker.SuperTooltip2"), My.Resources.Resources.planned_hole_color_3D_32x32, CType(resources.GetObject("PlannedHoleColorPicker.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("PlannedHoleColorPicker.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'SurveyedHoleColorPicker
         '
         resources.ApplyResources(Me.SurveyedHoleColorPicker, "SurveyedHoleColorPicker")
         Me.SurveyedHoleColorPicker.AutoExpandOnClick = True
         Me.SurveyedHoleColorPicker.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.SurveyedHoleColorPicker.Image = My.Resources.az.survey_hole_color_3D_32x32
+        Me.SurveyedHoleColorPicker.Image = My.Resources.Resources.survey_hole_color_3D_32x32
         Me.SurveyedHoleColorPicker.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.SurveyedHoleColorPicker.Name = "SurveyedHoleColorPicker"
         Me.SurveyedHoleColorPicker.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.SurveyedHoleColorPicker, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("SurveyedHoleColorPicker.SuperTooltip"), resources.GetString("SurveyedHoleColorPicker.SuperTooltip1"), resources.GetString("SurveyedHoleColorPicker.SuperTooltip2"), My.Resources.az.survey_hole_color_3D_32x32, CType(resources.GetObject("SurveyedHoleColorPicker.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("SurveyedHoleColorPicker.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.SurveyedHoleColorPicker, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("SurveyedHoleColorPicker.SuperTooltip"), resources.GetString("SurveyedHoleColorPicker.SuperTooltip1"), resources.GetString("SurveyedHoleColorPicker.SuperTooltip2"), My.Resources.Resources.survey_hole_color_3D_32x32, CType(resources.GetObject("SurveyedHoleColorPicker.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("SurveyedHoleColorPicker.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'RibbonBar1
         '
@@ -272,7 +272,7 @@ Partial Class SurveyedHoles_ManualImportForm2
         '
         resources.ApplyResources(Me.btn_survey_entry_mode, "btn_survey_entry_mode")
         Me.btn_survey_entry_mode.AutoExpandOnClick = True
-        Me.btn_survey_entry_mode.Image = My.Resources.az.survey_data_entry_32x32
+        Me.btn_survey_entry_mode.Image = My.Resources.Resources.survey_data_entry_32x32
         Me.btn_survey_entry_mode.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_survey_entry_mode.Name = "btn_survey_entry_mode"
         Me.btn_survey_entry_mode.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.btn_collar, Me.btn_toe, Me.btn_length, Me.btn_collar_and_toe, Me.btn_collar_length_rotation})
@@ -421,7 +421,7 @@ Partial Class SurveyedHoles_ManualImportForm2
         '
         resources.ApplyResources(Me.ButtonPrint, "ButtonPrint")
         Me.ButtonPrint.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.ButtonPrint.Image = My.Resources.az.print_32x32
+        Me.ButtonPrint.Image = My.Resources.Resources.print_32x32
         Me.ButtonPrint.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.ButtonPrint.Name = "ButtonPrint"
         Me.ButtonPrint.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ButtonSendToPrinter, Me.ButtonCopyClipboard})
@@ -928,16 +928,16 @@ Partial Class SurveyedHoles_ManualImportForm2
         Me.ProjectTreeControl.AllowRename = True
         Me.ProjectTreeControl.BlastNode.Font = Nothing
         Me.ProjectTreeControl.BlastNode.Height = 20
-        Me.ProjectTreeControl.BlastNode.Icon = My.Resources.az.blast_16x16
+        Me.ProjectTreeControl.BlastNode.Icon = My.Resources.Resources.blast_16x16
         Me.ProjectTreeControl.BlastResultNode.Font = Nothing
         Me.ProjectTreeControl.BlastResultNode.Height = 20
-        Me.ProjectTreeControl.BlastResultNode.Icon = My.Resources.az.distribution_16x16
+        Me.ProjectTreeControl.BlastResultNode.Icon = My.Resources.Resources.distribution_16x16
         Me.ProjectTreeControl.BlockModelEvaluationNode.Font = Nothing
         Me.ProjectTreeControl.BlockModelEvaluationNode.Height = 20
         Me.ProjectTreeControl.BlockModelEvaluationNode.Icon = Nothing
         Me.ProjectTreeControl.BlockModelNode.Font = Nothing
         Me.ProjectTreeControl.BlockModelNode.Height = 20
-        Me.ProjectTreeControl.BlockModelNode.Icon = My.Resources.az.block_model_16x16
+        Me.ProjectTreeControl.BlockModelNode.Icon = My.Resources.Resources.block_model_16x16
         Me.ProjectTreeControl.ComparisonNode.Font = Nothing
         Me.ProjectTreeControl.ComparisonNode.Height = 20
         Me.ProjectTreeControl.ComparisonNode.Icon = Nothing
@@ -946,48 +946,48 @@ Partial Class SurveyedHoles_ManualImportForm2
         Me.ProjectTreeControl.CostsAppliedNode.Icon = Nothing
         Me.ProjectTreeControl.DrillNode.Font = Nothing
         Me.ProjectTreeControl.DrillNode.Height = 20
-        Me.ProjectTreeControl.DrillNode.Icon = My.Resources.az.drill_16x161
+        Me.ProjectTreeControl.DrillNode.Icon = My.Resources.Resources.drill_16x161
         Me.ProjectTreeControl.ExplosiveNode.Font = Nothing
         Me.ProjectTreeControl.ExplosiveNode.Height = 20
-        Me.ProjectTreeControl.ExplosiveNode.Icon = My.Resources.az.primer_16x16
+        Me.ProjectTreeControl.ExplosiveNode.Icon = My.Resources.Resources.primer_16x16
         Me.ProjectTreeControl.FieldlNode.Font = Nothing
         Me.ProjectTreeControl.FieldlNode.Height = 20
         Me.ProjectTreeControl.FieldlNode.Icon = Nothing
         Me.ProjectTreeControl.GeneralContainerNode.Font = Nothing
         Me.ProjectTreeControl.GeneralContainerNode.Height = 20
-        Me.ProjectTreeControl.GeneralContainerNode.Icon = My.Resources.az.folder_closed_16x16
-        Me.ProjectTreeControl.GeneralContainerNode.OpenIcon = My.Resources.az.folder_open_16x16
+        Me.ProjectTreeControl.GeneralContainerNode.Icon = My.Resources.Resources.folder_closed_16x16
+        Me.ProjectTreeControl.GeneralContainerNode.OpenIcon = My.Resources.Resources.folder_open_16x16
         Me.ProjectTreeControl.MeshContainerNode.Font = Nothing
         Me.ProjectTreeControl.MeshContainerNode.Height = 20
-        Me.ProjectTreeControl.MeshContainerNode.Icon = My.Resources.az.wireframe_collection_folder_closed_16x16
-        Me.ProjectTreeControl.MeshContainerNode.OpenIcon = My.Resources.az.wireframe_collection_folder_open_16x16
+        Me.ProjectTreeControl.MeshContainerNode.Icon = My.Resources.Resources.wireframe_collection_folder_closed_16x16
+        Me.ProjectTreeControl.MeshContainerNode.OpenIcon = My.Resources.Resources.wireframe_collection_folder_open_16x16
         Me.ProjectTreeControl.MeshGroupContainerNode.Font = Nothing
         Me.ProjectTreeControl.MeshGroupContainerNode.Height = 20
-        Me.ProjectTreeControl.MeshGroupContainerNode.Icon = My.Resources.az.meshes_16x16
-        Me.ProjectTreeControl.MeshGroupContainerNode.OpenIcon = My.Resources.az.meshes_16x16
+        Me.ProjectTreeControl.MeshGroupContainerNode.Icon = My.Resources.Resources.meshes_16x16
+        Me.ProjectTreeControl.MeshGroupContainerNode.OpenIcon = My.Resources.Resources.meshes_16x16
         Me.ProjectTreeControl.MeshNode.Font = Nothing
         Me.ProjectTreeControl.MeshNode.Height = 20
-        Me.ProjectTreeControl.MeshNode.Icon = My.Resources.az.mesh_16x16
+        Me.ProjectTreeControl.MeshNode.Icon = My.Resources.Resources.mesh_16x16
         Me.ProjectTreeControl.MineNode.Font = Nothing
         Me.ProjectTreeControl.MineNode.Height = 20
-        Me.ProjectTreeControl.MineNode.Icon = My.Resources.az.mine_database_16x16
+        Me.ProjectTreeControl.MineNode.Icon = My.Resources.Resources.mine_database_16x16
         Me.ProjectTreeControl.Name = "ProjectTreeControl"
         Me.ProjectTreeControl.OreNode.Font = Nothing
         Me.ProjectTreeControl.OreNode.Height = 20
-        Me.ProjectTreeControl.OreNode.Icon = My.Resources.az.rock_database_16x16
+        Me.ProjectTreeControl.OreNode.Icon = My.Resources.Resources.rock_database_16x16
         Me.ProjectTreeControl.PathGroupContainerNode.Font = Nothing
         Me.ProjectTreeControl.PathGroupContainerNode.Height = 20
         Me.ProjectTreeControl.PathGroupContainerNode.Icon = Nothing
         Me.ProjectTreeControl.PathGroupContainerNode.OpenIcon = Nothing
         Me.ProjectTreeControl.PathNode.Font = Nothing
         Me.ProjectTreeControl.PathNode.Height = 20
-        Me.ProjectTreeControl.PathNode.Icon = My.Resources.az.polyline_16x16
+        Me.ProjectTreeControl.PathNode.Icon = My.Resources.Resources.polyline_16x16
         Me.ProjectTreeControl.ProjectNode.Font = Nothing
         Me.ProjectTreeControl.ProjectNode.Height = 20
         Me.ProjectTreeControl.ProjectNode.Icon = Nothing
         Me.ProjectTreeControl.ReferenceLineNode.Font = Nothing
         Me.ProjectTreeControl.ReferenceLineNode.Height = 20
-        Me.ProjectTreeControl.ReferenceLineNode.Icon = My.Resources.az.reference_line_16x16
+        Me.ProjectTreeControl.ReferenceLineNode.Icon = My.Resources.Resources.reference_line_16x16
         Me.ProjectTreeControl.ReportNode.Font = Nothing
         Me.ProjectTreeControl.ReportNode.Height = 20
         Me.ProjectTreeControl.ReportNode.Icon = Nothing
@@ -1000,14 +1000,14 @@ Partial Class SurveyedHoles_ManualImportForm2
         Me.ProjectTreeControl.RingMeshResultsNode.Icon = Nothing
         Me.ProjectTreeControl.RingNode.Font = Nothing
         Me.ProjectTreeControl.RingNode.Height = 20
-        Me.ProjectTreeControl.RingNode.Icon = My.Resources.az.ring_16x16
+        Me.ProjectTreeControl.RingNode.Icon = My.Resources.Resources.ring_16x16
         Me.ProjectTreeControl.RingSetContainerNode.Font = Nothing
         Me.ProjectTreeControl.RingSetContainerNode.Height = 20
-        Me.ProjectTreeControl.RingSetContainerNode.Icon = My.Resources.az.ring_collection_closed_16x16
-        Me.ProjectTreeControl.RingSetContainerNode.OpenIcon = My.Resources.az.ring_collection_open_16x16
+        Me.ProjectTreeControl.RingSetContainerNode.Icon = My.Resources.Resources.ring_collection_closed_16x16
+        Me.ProjectTreeControl.RingSetContainerNode.OpenIcon = My.Resources.Resources.ring_collection_open_16x16
         Me.ProjectTreeControl.RingSetReferenceLineNode.Font = Nothing
         Me.ProjectTreeControl.RingSetReferenceLineNode.Height = 20
-        Me.ProjectTreeControl.RingSetReferenceLineNode.Icon = My.Resources.az.polyline_16x16
+        Me.ProjectTreeControl.RingSetReferenceLineNode.Icon = My.Resources.Resources.polyline_16x16
         Me.ProjectTreeControl.ScenarioNode.Font = Nothing
         Me.ProjectTreeControl.ScenarioNode.Height = 20
         Me.ProjectTreeControl.ScenarioNode.Icon = Nothing

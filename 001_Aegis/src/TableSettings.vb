@@ -100,7 +100,7 @@ Partial Public Class RemoteDrillingTableHeader : Inherits TableHeader
                         UseProjectUnits = project_is_metric
                     Case UnitType.Metric
                         UseProjectUnits = True
-                    Case UnitType.US
+                    Case UnitType.Imperial
                         UseProjectUnits = False
                 End Select
                 Dim drilling_distance As Double

@@ -415,6 +415,12 @@ Public Class TestAbstractCompoundCommandForm
     Private Class CreateAUCCNumberCommandErrorFormatter
         Implements IErrorCodeMessageFormatter
 
+        Public ReadOnly Property ErrorCodeType As Type Implements IErrorCodeMessageFormatter.ErrorCodeType
+            Get
+                Return GetType(UUBase.AbstractUndoableCommand.ErrorCodes)
+            End Get
+        End Property
+
         Public Function GetErrorString(ByVal error_code As [Enum]) As String Implements IErrorCodeMessageFormatter.GetErrorString
             Dim str As String
 

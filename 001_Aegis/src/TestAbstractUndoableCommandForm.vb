@@ -202,6 +202,12 @@ Public Class TestAbstractUndoableCommandForm
 
     Private Class TestAbstractUndoableCommandMessageFormatter
         Implements UUBase.Commands.IErrorCodeMessageFormatter
+
+        Public ReadOnly Property ErrorCodeType As Type Implements UUBase.Commands.IErrorCodeMessageFormatter.ErrorCodeType
+            Get
+                Return GetType(UUBase.AbstractUndoableCommand.ErrorCodes)
+            End Get
+        End Property
         Public Function GetErrorString(ByVal ErrorCode As [Enum]) As String _
             Implements UUBase.Commands.IErrorCodeMessageFormatter.GetErrorString
             Dim Message As String

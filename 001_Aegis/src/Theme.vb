@@ -15,6 +15,182 @@ Partial Public Class Theme
     Implements ICloneable
     Implements IStromaPropertyGrid
 
+    ''' <summary>
+    ''' The Blue theme: the Office 2007 blue ribbon and docking, a steel-blue to white viewport,
+    ''' black holes and pivot points, red edited rings and reference lines, blue unedited rings.
+    ''' </summary>
+    Public Sub New()
+        _propertySettingsList = New List(Of PropertySettings)
+
+        _ribbonStyle = RibbonStyleType.LunaBlue
+        _dockingStyle = DockStyleType.Office2007LunaBlue
+        _applicationStyle = eStyle.Office2007Blue
+        _applicationColorTint = Color.Empty
+
+        _viewportTopColor = Color.SteelBlue
+        _viewportBottomColor = Color.White
+        _viewportTextOutlineColor = Color.Black
+        _viewportTextInsideColor = Color.White
+        _viewportTextOutlineThickness = 1.0!
+        _viewportTextFont = New Font("Tahoma", 9.0!)
+        _viewportTextColor = Color.Black
+        _panelColor = Color.FromArgb(255, 227, 239, 255)
+        _graphTopColor = Color.SteelBlue
+        _graphBottomColor = Color.White
+        _gradientStartColor = Color.FromArgb(255, 227, 239, 255)
+        _gradientEndColor = Color.FromArgb(255, 175, 210, 255)
+        _hintWindowTextColor = Color.Black
+        _hintWindowBackgroundColor = Color.LightYellow
+        _displayCADHintWindow = CADViewportControl.CADHintWindowDisplayStatus.Full_CAD_Integration
+
+        _largeIcons = False
+        _showEmptyTreeNodes = True
+        _disableAeroOnStartup = False
+        _automaticProjectSave = False
+        _showWireframeEdges = True
+        _showWireframeTriangles = False
+        _displayHiddenWireframesInSections = False
+
+        _slicedHoleColor = Color.Gray
+        _pivotingRegionColor = Color.DarkGreen
+        _pivotPointColor = Color.Black
+        _drillMastColor = Color.Blue
+        _drillDirectionIndicatorColor = Color.Yellow
+        _holeColor = Color.Black
+        _holeCollarColor = Color.Green
+        _holeToeColor = Color.Red
+        _referenceLineColor = Color.Red
+        _uneditedRingColor = Color.Blue
+        _editedRingColor = Color.Red
+        _surveyedRingColor = Color.Magenta
+        _slotOutlineColor = Color.Black
+        _showSlotBackground = True
+        _slotHolesOutOfRingPlane = DashStyle.Dash
+
+        _enableHoleFreePositionMode = False
+        _HoleScale = 1.0!
+        _holeLineStyle = DashStyle.Solid
+        _showHoleLabels = True
+        _surveyedHoleColor = Color.Magenta
+        _surveyedHoleScale = 1.0!
+        _surveyedHoleLineStyle = DashStyle.Solid
+        _showHoleCollarPivotLines = False
+        _holeCollarPivotLineColor = Color.Gray
+        _holeCollarPivotLineStyle = DashStyle.Dash
+        _showDrillRigOutline = True
+        _drillRigOutlineColor = Color.Gray
+
+        _lightTableProperties = New LightTableSettings() With {
+            .ShowLightTableHoles = False,
+            .LightTableRingsAhead = 1,
+            .LightTableRingsAheadLineStyle = New UUBase.Common.ObjectStyles.LineStyle2(Color.LightGray, 1.0!, DashStyle.Solid),
+            .LightTableRingsBehind = 1,
+            .LightTableRingsBehindLineStyle = New UUBase.Common.ObjectStyles.LineStyle2(Color.LightGray, 1.0!, DashStyle.Solid),
+            .LightTableRingsAheadForCharges = 1,
+            .LightTableRingsAheadChargesLineStyle = New UUBase.Common.ObjectStyles.LineStyle2(Color.LightGray, 1.0!, DashStyle.Solid),
+            .LightTableRingsBehindForCharges = 1,
+            .LightTableRingsBehindChargesLineStyle = New UUBase.Common.ObjectStyles.LineStyle2(Color.LightGray, 1.0!, DashStyle.Solid)}
+        _plannedHoleOverlaySettings = New HoleOverlaySettings()
+        _adjacentRingSettings = New AdjacentRingsDisplaySettings()
+
+        _stopDrillingIfOutsideStopeLimit = True
+        _ignoreDrillRegionForSlotPlacement = False
+        _useTrueOffset = False
+        _useTrueBurdens = False
+        _sortHoleListingsTableCW = True
+
+        buildPropertySettingsList()
+    End Sub
+
+    ''' <summary>
+    ''' A theme read from a stream written by <see cref="writeToStream"/> (data version
+    ''' THEME_DATA_VERSION). Values the stream does not hold keep the Blue theme's.
+    ''' </summary>
+    ''' <exception cref="NotSupportedException">The stream holds theme data of an older version,
+    ''' whose layout this reader does not know.</exception>
+    Public Sub New(ByVal inputStream As IO.Stream)
+        Me.New()
+        ' Not disposed: disposing the reader would close the caller's stream.
+        Dim reader As New IO.BinaryReader(inputStream)
+        Dim version = reader.ReadInt32()
+        VersionHelpers.CheckVersion(THEME_DATA_VERSION, version, [GetType]().Name)
+        If version < THEME_DATA_VERSION Then
+            Throw New NotSupportedException(String.Format("Theme data of version {0} cannot be read: only version {1} is known.", version, THEME_DATA_VERSION))
+        End If
+
+        ' Field for field the order of writeToStream.
+        _ribbonStyle = CType(reader.ReadInt32(), RibbonStyleType)
+        _dockingStyle = CType(reader.ReadInt32(), DockStyleType)
+        _viewportTopColor = reader.ReadColor()
+        _viewportBottomColor = reader.ReadColor()
+        _viewportTextOutlineColor = reader.ReadColor()
+        _viewportTextInsideColor = reader.ReadColor()
+        _viewportTextOutlineThickness = reader.ReadSingle()
+        _viewportTextFont = reader.ReadFont()
+        _panelColor = reader.ReadColor()
+        _graphTopColor = reader.ReadColor()
+        _graphBottomColor = reader.ReadColor()
+        _gradientStartColor = reader.ReadColor()
+        _gradientEndColor = reader.ReadColor()
+        _hintWindowTextColor = reader.ReadColor()
+        _hintWindowBackgroundColor = reader.ReadColor()
+        _largeIcons = reader.ReadBoolean()
+        _showEmptyTreeNodes = reader.ReadBoolean()
+        _viewportTextColor = reader.ReadColor()
+        _showWireframeEdges = reader.ReadBoolean()
+        _showWireframeTriangles = reader.ReadBoolean()
+        _slicedHoleColor = reader.ReadColor()
+        _pivotingRegionColor = reader.ReadColor()
+        _pivotPointColor = reader.ReadColor()
+        _drillMastColor = reader.ReadColor()
+        _holeColor = reader.ReadColor()
+        _referenceLineColor = reader.ReadColor()
+        _drillDirectionIndicatorColor = reader.ReadColor()
+        _uneditedRingColor = reader.ReadColor()
+        _editedRingColor = reader.ReadColor()
+        _slotOutlineColor = reader.ReadColor()
+        _disableAeroOnStartup = reader.ReadBoolean()
+        ' The hint-window status is stored as a byte with bit number CInt(status) set.
+        Dim hintMask = reader.ReadByte()
+        For bit As Integer = 0 To 7
+            If UUBase.Common.Math.BitMask.IsBitOn(hintMask, bit) AndAlso
+               [Enum].IsDefined(GetType(CADViewportControl.CADHintWindowDisplayStatus), bit) Then
+                _displayCADHintWindow = CType(bit, CADViewportControl.CADHintWindowDisplayStatus)
+                Exit For
+            End If
+        Next
+        _holeCollarColor = reader.ReadColor()
+        _holeToeColor = reader.ReadColor()
+
+        If reader.ReadBoolean() Then _lightTableProperties = New LightTableSettings(inputStream) Else _lightTableProperties = Nothing
+        _displayHiddenWireframesInSections = reader.ReadBoolean()
+        _enableHoleFreePositionMode = reader.ReadBoolean()
+        _HoleScale = reader.ReadSingle()
+        _holeLineStyle = CType(reader.ReadInt32(), DashStyle)
+        _showHoleCollarPivotLines = reader.ReadBoolean()
+        _holeCollarPivotLineColor = reader.ReadColor()
+        _holeCollarPivotLineStyle = CType(reader.ReadInt32(), DashStyle)
+        _showDrillRigOutline = reader.ReadBoolean()
+        _drillRigOutlineColor = reader.ReadColor()
+        If reader.ReadBoolean() Then _plannedHoleOverlaySettings = New HoleOverlaySettings(inputStream) Else _plannedHoleOverlaySettings = Nothing
+        _surveyedHoleScale = reader.ReadSingle()
+        _surveyedHoleLineStyle = CType(reader.ReadInt32(), DashStyle)
+        _surveyedHoleColor = reader.ReadColor()
+        _surveyedRingColor = reader.ReadColor()
+        _showSlotBackground = reader.ReadBoolean()
+        _slotHolesOutOfRingPlane = CType(reader.ReadInt32(), DashStyle)
+        _stopDrillingIfOutsideStopeLimit = reader.ReadBoolean()
+        If reader.ReadBoolean() Then _adjacentRingSettings = New AdjacentRingsDisplaySettings(inputStream) Else _adjacentRingSettings = Nothing
+        _useTrueOffset = reader.ReadBoolean()
+        _automaticProjectSave = reader.ReadBoolean()
+        _showHoleLabels = reader.ReadBoolean()
+        _useTrueBurdens = reader.ReadBoolean()
+        _sortHoleListingsTableCW = reader.ReadBoolean()
+        _applicationColorTint = reader.ReadColor()
+        _applicationStyle = CType(reader.ReadInt32(), eStyle)
+        _ignoreDrillRegionForSlotPlacement = reader.ReadBoolean()
+    End Sub
+
     Private Const THEME_DATA_VERSION As Integer = 25
 
     ''' <summary>
@@ -310,11 +486,11 @@ Partial Public Class Theme
 
     Public Function Clone() As Theme
         Dim ms As New IO.MemoryStream()
-        ' Cloning is a save-and-reload round trip, always at Version.Latest. The copy holds
+        ' Cloning is a save-and-reload round trip, always at Version.MostRecent. The copy holds
         ' exactly what writeToStream saves. Nested settings objects come back as new instances
         ' rather than shared references, PropertyChanged subscribers are not carried over, and any
         ' field added without a matching write is not carried into the copy.
-        writeToStream(ms, calmeZo.Aegis.Base.Version.Latest)
+        writeToStream(ms, calmeZo.Aegis.Base.Version.MostRecent)
         ' writeToStream leaves the position at the end of the data. Without rewinding, the stream
         ' constructor would start reading past it.
         ms.Seek(0, IO.SeekOrigin.Begin)

@@ -8,6 +8,12 @@ Partial Public Class ThreadedMeshSplitter
     Private _cancellation_token_source As CancellationTokenSource
     Private _thread As Thread
 
+    ''' <summary>A splitter whose events carry the caller's context and that stops when the token source is cancelled.</summary>
+    Public Sub New(context As SynchronizationContext, cancellation_token_source As CancellationTokenSource)
+        _context = context
+        _cancellation_token_source = cancellation_token_source
+    End Sub
+
 #Region "Events"
     ''' <summary>
     ''' These events are raised on the worker thread; handlers get _context to marshal to the UI
@@ -144,6 +150,11 @@ Partial Public Class ThreadedMeshSplitter
     Protected Partial Class SplitMeshRingItem
         Inherits SplitMeshPlaneItem
         Private _ring As RingEntity
+
+        Public Sub New(ring As RingEntity)
+            MyBase.New(ring.Ring.plane, ring.Id)
+            _ring = ring
+        End Sub
         ''' <summary>
         ''' Ring items find neighbours through ring links and ignore planes_list order.
         ''' </summary>
@@ -169,6 +180,11 @@ Partial Public Class ThreadedMeshSplitter
     Partial Public Class SplitMeshPlaneItem
         Protected _plane As Plane3
         Protected _name As String
+
+        Public Sub New(plane As Plane3, name As String)
+            _plane = plane
+            _name = name
+        End Sub
         Public Overridable Function GetNextPlaneItem(planes_list As List(Of SplitMeshPlaneItem)) As Plane3
             ' The neighbour comes from list position; the last item has none.
             If Not planes_list.Last Is Me AndAlso planes_list IsNot Nothing AndAlso planes_list.Count >= 1 Then

@@ -253,7 +253,7 @@ Implements IBindableObject
         ' ShowDisabledHoles and ShowSlotHoleColumn are left at their Boolean default of False. The
         ' setters run on a new instance with no subscribers, so nothing is notified.
         Return New TimingGridSettings With {.NumDecimalDigits = 1,
-                                           .ShowTrailingZeros = True, .Units = GridUnits.Meters, .LevelOfDetail = GridLevelDetail.Hole,
+                                           .ShowTrailingZeros = True, .Units = GridUnits.Metric, .LevelOfDetail = GridLevelDetail.Hole,
                                            .ShowHoleLengthColumn = False, .ShowChargeLengthColumn = False}
     End Function
 

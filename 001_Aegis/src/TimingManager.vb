@@ -318,7 +318,7 @@ Partial Public Class TimingManager
         End Get
     End Property
 
-    Public Property ControlsEnabled As Boolean
+    Public Property ControlsEnabled As Boolean Implements IParentForm.ControlsEnabled
 #End Region
 
 #Region "Subs"

@@ -59,7 +59,7 @@ Public Class TimingManagerController
     ''' loop.
     ''' </summary>
     Private Sub GridSettingsPropertyChangedHandler(sender As Object, e As PropertyChangedEventArgs)
-        If e.PropertyName = TimingGridSettings.PI_LEVEL_OF_DETAIL Then
+        If e.PropertyName = TimingGridSettings.PI_LEVEL_DETAIL Then
             UpdateTimingEntryMode(Settings.GridSettings.LevelOfDetail)
         ElseIf e.PropertyName = TimingGridSettings.PI_SHOW_HOLE_LENGTH_COLUMN Then
             SetShowHoleLengthColumn(Settings.GridSettings.ShowHoleLengthColumn)

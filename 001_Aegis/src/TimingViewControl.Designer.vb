@@ -103,7 +103,7 @@ Partial Class TimingViewControl
         '
         Me.btn_ringset.AutoExpandOnClick = True
         Me.btn_ringset.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.btn_ringset.Image = My.Resources.Images.ringset_16x16
+        Me.btn_ringset.Image = My.Resources.Resources.ringset_16x16
         Me.btn_ringset.Items = Nothing
         Me.btn_ringset.Name = "btn_ringset"
         Me.btn_ringset.SelectedItem = Nothing
@@ -112,7 +112,7 @@ Partial Class TimingViewControl
         'ButtonItem7
         '
         Me.ButtonItem7.AutoExpandOnClick = True
-        Me.ButtonItem7.Image = My.Resources.Images.plane_16x16
+        Me.ButtonItem7.Image = My.Resources.Resources.plane_16x16
         Me.ButtonItem7.ItemAlignment = DevComponents.DotNetBar.eItemAlignment.Far
         Me.ButtonItem7.Name = "ButtonItem7"
         Me.ButtonItem7.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.LabelItem1, Me.btn_zoom_fit, Me.btn_center_viewport, Me.btn_measuring_tool, Me.ButtonItem1, Me.btn_elevation})
@@ -133,7 +133,7 @@ Partial Class TimingViewControl
         '
         'btn_zoom_fit
         '
-        Me.btn_zoom_fit.Image = My.Resources.Images.zoom_fit_16x16
+        Me.btn_zoom_fit.Image = My.Resources.Resources.zoom_fit_16x16
         Me.btn_zoom_fit.Name = "btn_zoom_fit"
         resources.ApplyResources(Me.btn_zoom_fit, "btn_zoom_fit")
         '
@@ -145,7 +145,7 @@ Partial Class TimingViewControl
         'btn_measuring_tool
         '
         Me.btn_measuring_tool.AutoCheckOnClick = True
-        Me.btn_measuring_tool.Image = My.Resources.Images.tool_ruler_16x16
+        Me.btn_measuring_tool.Image = My.Resources.Resources.tool_ruler_16x16
         Me.btn_measuring_tool.Name = "btn_measuring_tool"
         resources.ApplyResources(Me.btn_measuring_tool, "btn_measuring_tool")
         '
@@ -261,7 +261,7 @@ Partial Class TimingViewControl
         '
         'btn_cm_zoom_fit
         '
-        Me.btn_cm_zoom_fit.Image = My.Resources.Images.zoom_fit_16x16
+        Me.btn_cm_zoom_fit.Image = My.Resources.Resources.zoom_fit_16x16
         Me.btn_cm_zoom_fit.Name = "btn_cm_zoom_fit"
         resources.ApplyResources(Me.btn_cm_zoom_fit, "btn_cm_zoom_fit")
         '
@@ -273,7 +273,7 @@ Partial Class TimingViewControl
         'btn_cm_measure
         '
         Me.btn_cm_measure.AutoCheckOnClick = True
-        Me.btn_cm_measure.Image = My.Resources.Images.tool_ruler_16x16
+        Me.btn_cm_measure.Image = My.Resources.Resources.tool_ruler_16x16
         Me.btn_cm_measure.Name = "btn_cm_measure"
         resources.ApplyResources(Me.btn_cm_measure, "btn_cm_measure")
         '
@@ -333,7 +333,7 @@ Partial Class TimingViewControl
         '
         'btn_hole_edit_delays
         '
-        Me.btn_hole_edit_delays.Image = My.Resources.Images.edit_input_box_16x16
+        Me.btn_hole_edit_delays.Image = My.Resources.Resources.edit_input_box_16x16
         Me.btn_hole_edit_delays.Name = "btn_hole_edit_delays"
         resources.ApplyResources(Me.btn_hole_edit_delays, "btn_hole_edit_delays")
         '
@@ -345,7 +345,7 @@ Partial Class TimingViewControl
         'btn_hole_clear
         '
         Me.btn_hole_clear.BeginGroup = True
-        Me.btn_hole_clear.Image = My.Resources.Images.delete_16x16
+        Me.btn_hole_clear.Image = My.Resources.Resources.delete_16x16
         Me.btn_hole_clear.Name = "btn_hole_clear"
         resources.ApplyResources(Me.btn_hole_clear, "btn_hole_clear")
         '

@@ -19,6 +19,13 @@ Public Class TooltipOverlay
     Private _control As Windows.Forms.Control
     Private _hotObject As Object
 
+    ''' <summary>An overlay that shows its tooltips over the control, after the pointer has rested half a second.</summary>
+    Public Sub New(control As Windows.Forms.Control)
+        ScreenMovementTimer = New Windows.Forms.Timer() With {.Interval = 500}
+        AddHandler ScreenMovementTimer.Tick, AddressOf MoveTimer_Tick
+        Me.Control = control
+    End Sub
+
     Public Property Control As Windows.Forms.Control
         Get
             ' Returns Nothing for a disposed control, so the Nothing checks elsewhere also skip

@@ -32,7 +32,7 @@ Public Class TransparencyToggleState
         AddHandler getViewport.SelectionChanged, AddressOf selectionChangedHandler
 
         For Each m As CADMesh In Me.GlobalSettings.ActiveProject.CADMeshes
-            m.brightness = Intensity.Disabled
+            m.brightness = Intensity.Dark
         Next
     End Sub
 

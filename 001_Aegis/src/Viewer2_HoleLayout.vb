@@ -78,7 +78,7 @@ Public Class AnglePropertyReflector
         Else
             ' Only Double values are accepted; binding any other property type fails here, naming
             ' the property and the instance type.
-            Throw New Exception(String.Format(RM_Aegis.str_ProEx_PropReflector_Invalid_Bind, _propertyName, Me.Instance.GetType.Name))
+            Throw New Exception(String.Format(My.Resources.UI_Strings.str_ProEx_PropReflector_Invalid_Bind, _propertyName, Me.Instance.GetType.Name))
 
         End If
 
@@ -119,7 +119,7 @@ Public Class AxisPropertyReflector
 
         Else
             ' Any non-Integer bound value fails here, naming the property and the instance type.
-            Throw New Exception(String.Format(RM_Aegis.str_ProEx_PropReflector_Invalid_Bind, _propertyName, Me.Instance.GetType.Name))
+            Throw New Exception(String.Format(My.Resources.UI_Strings.str_ProEx_PropReflector_Invalid_Bind, _propertyName, Me.Instance.GetType.Name))
 
         End If
         Return value

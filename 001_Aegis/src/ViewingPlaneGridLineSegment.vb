@@ -8,6 +8,12 @@ Public Class ViewingPlaneGridLineSegment
 
 #Region " Public Properties "
 
+    Public Sub New(line_segment As LineSegment, is_major_gridline As Boolean, value As Double)
+        Me.LineSegment = line_segment
+        Me.IsMajorGridline = is_major_gridline
+        Me.Value = value
+    End Sub
+
     Public Property LineSegment() As LineSegment
 
     Public Property IsMajorGridline() As Boolean

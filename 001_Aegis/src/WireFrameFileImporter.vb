@@ -25,6 +25,19 @@ Public Class WireframeFileImporter
 
 #End Region
 
+    Public Sub New()
+    End Sub
+
+    ''' <summary>An importer of the file, whose coordinates are written in the given unit; it reports its progress.</summary>
+    Public Sub New(filePath As String, fileUnits As UUBase.Common.Math.Units.Length.Unit)
+        Me.FilePath = filePath
+        Me.FileName = System.IO.Path.GetFileName(filePath)
+        Me.Name = System.IO.Path.GetFileNameWithoutExtension(filePath)
+        Me.FileUnits = fileUnits
+        WorkerReportsProgress = True
+        WorkerSupportsCancellation = True
+    End Sub
+
     Friend Shared Function AlwaysTrue() As Boolean
         Return True
     End Function

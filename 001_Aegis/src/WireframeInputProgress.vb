@@ -21,6 +21,17 @@ Public Class WireframeInputProgress
     ''' </summary>
     Private meshesWithOpacity As List(Of AegisMesh)
 
+    ''' <summary>Reads the importers' files one after another once shown, then adds their meshes to the active project.</summary>
+    Public Sub New(importers As IEnumerable(Of WireframeFileImporter), globalSettings As GlobalSettings)
+        InitializeComponent()
+        _global = globalSettings
+        importEnumerator = importers.ToList().GetEnumerator()
+        allMeshes = New List(Of AegisMesh)
+        meshesWithOpacity = New List(Of AegisMesh)
+        AddHandler Shown, AddressOf PaintNeonButton_Click
+        AddHandler FormClosing, AddressOf WireframeInputProgress_FormClosing
+    End Sub
+
     ''' <summary>
     ''' Collects the meshes of the finished importer and starts the next one, or paints the meshes when all are done.
     ''' </summary>

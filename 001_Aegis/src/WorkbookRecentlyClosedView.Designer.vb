@@ -63,7 +63,7 @@ Partial Class WorkbookRecentlyClosedView
         Me.btn_banish.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
         Me.btn_banish.Name = "btn_banish"
         Me.btn_banish.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.btn_banish, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("btn_banish.SuperTooltip"), resources.GetString("btn_banish.SuperTooltip1"), resources.GetString("btn_banish.SuperTooltip2"), Global.Aegis.My.Resources.az.delete_32x32, CType(resources.GetObject("btn_banish.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("btn_banish.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.btn_banish, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("btn_banish.SuperTooltip"), resources.GetString("btn_banish.SuperTooltip1"), resources.GetString("btn_banish.SuperTooltip2"), Global.Aegis.My.Resources.Resources.delete_32x32, CType(resources.GetObject("btn_banish.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("btn_banish.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'btn_restore
         '
@@ -72,7 +72,7 @@ Partial Class WorkbookRecentlyClosedView
         Me.btn_restore.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
         Me.btn_restore.Name = "btn_restore"
         Me.btn_restore.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.btn_restore, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("btn_restore.SuperTooltip"), resources.GetString("btn_restore.SuperTooltip1"), resources.GetString("btn_restore.SuperTooltip2"), Global.Aegis.My.Resources.az.refresh_update_32x32, CType(resources.GetObject("btn_restore.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("btn_restore.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.btn_restore, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("btn_restore.SuperTooltip"), resources.GetString("btn_restore.SuperTooltip1"), resources.GetString("btn_restore.SuperTooltip2"), Global.Aegis.My.Resources.Resources.refresh_update_32x32, CType(resources.GetObject("btn_restore.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("btn_restore.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'PanelEx1
         '

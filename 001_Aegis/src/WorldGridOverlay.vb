@@ -130,7 +130,7 @@ Public Class WorldGridOverlay
                             If GridDisplaySettings.XAxisDisplaySettings.ShowGridLabels Then
                                 ' The label shows the value in scaled units. With NoRounding it
                                 ' uses the default ToString of the current culture.
-                                Dim DrawText As String = If(GridDisplaySettings.XAxisDisplaySettings.NoRounding, nextXinWorld.ToString, XRounding.RoundToString(nextXinWorld, False))
+                                Dim DrawText As String = If(GridDisplaySettings.XAxisDisplaySettings.NoRounding, nextXinWorld.ToString, XRounding.RoundToString(nextXinWorld, False, Globalization.CultureInfo.CurrentCulture))
                                 If Not String.IsNullOrEmpty(GridDisplaySettings.XAxisDisplaySettings.LabelPrefix) Then DrawText = $"{GridDisplaySettings.XAxisDisplaySettings.LabelPrefix}{DrawText}"
                                 If Not String.IsNullOrEmpty(GridDisplaySettings.XAxisDisplaySettings.LabelSuffix) Then DrawText = $"{DrawText}{GridDisplaySettings.XAxisDisplaySettings.LabelSuffix}"
                                 DrawRangeText(New LineSegmentF(screen_points(0), screen_points(1)), DrawText, g, GridDisplaySettings.XAxisDisplaySettings, viewport)
@@ -174,7 +174,7 @@ Public Class WorldGridOverlay
                             If GridDisplaySettings.YAxisDisplaySettings.ShowMajorGridLines Then g.DrawSafeLine(MajorLinePen, screen_points(0), screen_points(1))
                             'draw text number
                             If GridDisplaySettings.YAxisDisplaySettings.ShowGridLabels Then
-                                Dim DrawText = If(GridDisplaySettings.YAxisDisplaySettings.NoRounding, nextYinWorld.ToString, YRounding.RoundToString(nextYinWorld, False))
+                                Dim DrawText = If(GridDisplaySettings.YAxisDisplaySettings.NoRounding, nextYinWorld.ToString, YRounding.RoundToString(nextYinWorld, False, Globalization.CultureInfo.CurrentCulture))
                                 If Not String.IsNullOrEmpty(GridDisplaySettings.YAxisDisplaySettings.LabelPrefix) Then DrawText = $"{GridDisplaySettings.YAxisDisplaySettings.LabelPrefix}{DrawText}"
                                 If Not String.IsNullOrEmpty(GridDisplaySettings.YAxisDisplaySettings.LabelSuffix) Then DrawText = $"{DrawText}{GridDisplaySettings.YAxisDisplaySettings.LabelSuffix}"
                                 DrawRangeText(New LineSegmentF(screen_points(0), screen_points(1)), DrawText, g, GridDisplaySettings.YAxisDisplaySettings, viewport)

@@ -48,7 +48,7 @@ Namespace Global.Actions
             If ringEntity.RingSet Is Nothing Then Exit Sub
             If ringEntity.RingSet.Drill Is Nothing Then Exit Sub
             Dim fileName As String = UUBase.Common.files.Paths.MakeSafeFilename(String.Format("ring_F45E9636", ringEntity.RingSet.ID, ringEntity.Id), "_"c)
-            Dim filePath As String = SaveFileDialogPrompt(parentForm, String.Format(My.Resources.UI_Strings.str_Export_to_an_IREDES_file, ringEntity.Id), My.Resources.UI_Strings.str_IREDES_Format_xml_xml, fileName)
+            Dim filePath As String = SaveFileDialogPrompt(parentForm, String.Format(Aegis.My.Resources.UI_Strings.str_Export_to_an_IREDES_file, ringEntity.Id), Aegis.My.Resources.UI_Strings.str_IREDES_Format_xml_xml, fileName)
             ' An empty path means the user cancelled the dialog, so nothing is written.
             If String.IsNullOrEmpty(filePath) Then Exit Sub
             ' This drill is built without a transformation, unlike the stope and scenario exports.
@@ -57,7 +57,7 @@ Namespace Global.Actions
             ' If conversion yields Nothing, the export stops without touching the chosen file.
             If ringByVRS Is Nothing Then Exit Sub
             Dim handedness As IREDES.Core.IREDES_Base.CoordinateSystemConvention = ringByVRS.GetHandedness()
-            Dim creator = My.Resources.UI_Strings.str_Exported_by_Aegis_www_calmezo_ca
+            Dim creator = Aegis.My.Resources.UI_Strings.str_Exported_by_Aegis_www_calmezo_ca
             Dim xdoc As System.Xml.Linq.XDocument = IREDES.Core.DRPlanFactory.GetDRPLan(IREDES.Core.DRPlanFactory.DRPPLanVersion.Default, ringByVRS, False, drill, creator, handedness, True, False, False, False, Nothing)
             ' FileMode.Create replaces any existing file at that path.
             Using fileStream As New FileStream(filePath, FileMode.Create)
@@ -80,7 +80,7 @@ Namespace Global.Actions
             ' change.
             For Each ringFromRingSet In stope.RingEntities
                 If String.IsNullOrEmpty(ringFromRingSet.Id) Then
-                    MessageBox.Show(parentForm, My.Resources.UI_Strings.str_One_of_the_rings_doesn_have_valid_name, "Error__Cannot_export_to_IREDES_fi_A632C011", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    MessageBox.Show(parentForm, Aegis.My.Resources.UI_Strings.str_One_of_the_rings_doesn_have_valid_name, "Error__Cannot_export_to_IREDES_fi_A632C011", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
                 End If
                 Dim ringCoordinateSystem = ringFromRingSet.ToIREDESRing()
@@ -112,7 +112,7 @@ Namespace Global.Actions
         <System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)>
         Public Sub ExportScenarioToIREDESFile(scen As Scenario, parentForm As System.Windows.Forms.Form, settings As GlobalSettings)
             If scen.RingSets Is Nothing OrElse scen.GetRingSetCount() = 0 Then
-                MessageBox.Show(parentForm, My.Resources.UI_Strings.str_The_scenario_does_not_contain_any, "Error__Cannot_export_to_IREDES_fi_A632C011", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(parentForm, Aegis.My.Resources.UI_Strings.str_The_scenario_does_not_contain_any, "Error__Cannot_export_to_IREDES_fi_A632C011", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
             End If
 
@@ -126,7 +126,7 @@ Namespace Global.Actions
                 For Each ringFromRingSet In item.RingEntities
                     ' An empty ring Id in any ring set stops the whole scenario export.
                     If String.IsNullOrEmpty(ringFromRingSet.Id) Then
-                        MessageBox.Show(parentForm, My.Resources.UI_Strings.str_One_of_the_rings_doesn_have_valid_name, "Error__Cannot_export_to_IREDES_fi_A632C011", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        MessageBox.Show(parentForm, Aegis.My.Resources.UI_Strings.str_One_of_the_rings_doesn_have_valid_name, "Error__Cannot_export_to_IREDES_fi_A632C011", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Exit Sub
                     End If
                     Dim ringCoordinateSystem = ringFromRingSet.ToIREDESRing()
@@ -169,13 +169,13 @@ Namespace Global.Actions
             Dim iredesStope = New IREDES.Core.Stope(stope.ID)
             For Each ringFromRingSet In stope.RingEntities
                 If String.IsNullOrEmpty(ringFromRingSet.Id) Then
-                    MessageBox.Show(parentForm, My.Resources.UI_Strings.str_One_of_the_rings_doesn_have_valid_name, "Error__Cannot_export_to_IREDES_fi_A632C011", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    MessageBox.Show(parentForm, Aegis.My.Resources.UI_Strings.str_One_of_the_rings_doesn_have_valid_name, "Error__Cannot_export_to_IREDES_fi_A632C011", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
                 End If
                 ' Quality reports need at least one hole in every ring. A single empty ring aborts
                 ' the whole report.
                 If ringFromRingSet.Ring.Holes.Count = 0 Then
-                    MessageBox.Show(parentForm, My.Resources.UI_Strings.str_One_of_the_rings_contains_no_holes, My.Resources.UI_Strings.str_Aegis_IREDES_Quality_Report, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    MessageBox.Show(parentForm, Aegis.My.Resources.UI_Strings.str_One_of_the_rings_contains_no_holes, Aegis.My.Resources.UI_Strings.str_Aegis_IREDES_Quality_Report, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
                 End If
                 Dim ringCoordinateSystem = ringFromRingSet.ToIREDESRing()

@@ -166,7 +166,7 @@ Partial Class ExceptionViewer
         'PictureBox1
         '
         resources.ApplyResources(Me.PictureBox1, "PictureBox1")
-        Me.PictureBox1.BackgroundImage = My.Resources.Icons.AEGIS_128x128
+        Me.PictureBox1.BackgroundImage = My.Resources.Resources.AEGIS_128x128
         Me.PictureBox1.Name = "PictureBox1"
         Me.PictureBox1.TabStop = False
         '

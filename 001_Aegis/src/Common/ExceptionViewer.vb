@@ -34,7 +34,30 @@ Public Class ExceptionViewer
     Private Property CurrentScreenCapture As Bitmap
     Private Property RecipientEmailAddress As String
 
-    Private Sub ExceptionViewer_Load(sender As Object, e As EventArgs)
+    ''' <summary>Shows the exception, its program and system; the user adds a comment and an e-mail address.</summary>
+    Public Sub New(handler As ExceptionHandler)
+        InitializeComponent()
+        CurrentException = handler
+        ExceptionMessage = handler.ExceptionMessage
+        ApplicationVersion = handler.ApplicationVersion
+        RecipientEmailAddress = ProjectConstants.SupportEmailAddress
+
+        _dataBindingController = New RecursiveDataBindingController(handler)
+        _dataBindingController.add(ApplicationNameTextBox, "Text", NameOf(ExceptionHandler.ApplicationName))
+        _dataBindingController.add(ApplicationVersionTextBox, "Text", NameOf(ExceptionHandler.ApplicationVersion))
+        _dataBindingController.add(CurrentTimeTextBox, "Text", NameOf(ExceptionHandler.TimeOccurred))
+        _dataBindingController.add(OSTextBox, "Text", NameOf(ExceptionHandler.OSVersionInformation))
+        _dataBindingController.add(ExceptionMessageTextbox, "Text", NameOf(ExceptionHandler.ExceptionMessage))
+        _dataBindingController.add(ExceptionMessageTextBox2, "Text", NameOf(ExceptionHandler.ExceptionMessage))
+        _dataBindingController.add(ExceptionSourceTextBox, "Text", NameOf(ExceptionHandler.ExceptionSource))
+        _dataBindingController.add(ExceptionTypeTextBox, "Text", NameOf(ExceptionHandler.ExceptionType))
+        _dataBindingController.add(ExceptionStackTraceTextBox, "Text", NameOf(ExceptionHandler.StackTrace))
+        _dataBindingController.add(UserEmailAddressTextBox, "Text", NameOf(ExceptionHandler.EmailAddress))
+        _dataBindingController.add(UserCommentTextBox, "Text", NameOf(ExceptionHandler.UserComment))
+        IncludeScreenCaptureCheckBox.Checked = handler.SaveScreenCaptures
+    End Sub
+
+    Private Sub ExceptionViewer_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.Text = String.Format(UI_Strings.str_Exception_Encountered, ExceptionMessage, ApplicationVersion)
         TryShowNextScreenCapture()
     End Sub

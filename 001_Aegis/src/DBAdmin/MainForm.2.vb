@@ -52,14 +52,14 @@ Partial Public Class MainForm
     End Sub
     '====================================================================================================================================================================================
 
-    Private Sub DBAdminFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub DBAdminFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' The prompt appears only when the repository reports unsaved changes. The default button
         ' is Yes, so pressing Enter saves.
         If m_CompressFRSRepo.IsDirty Then
 
             Select Case MessageBox.Show(Me, My.Resources.UI_Strings.str_Save_all_changes_to_the_database, My.Resources.UI_Strings.str_DBAdmin_Database_Changes_Detected, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
                 Case System.Windows.Forms.DialogResult.Yes
-                    SaveDatabaseOperation()
+                    SaveItem()
 
                 Case System.Windows.Forms.DialogResult.No
                     ' Reverting before CompleteClosing means the discarded edits are gone from the
@@ -76,7 +76,7 @@ Partial Public Class MainForm
         End If
 
         ' Reached on a clean repository, after Yes and after No. Only Cancel skips it.
-        CompleteClosing()
+        CloseAllDockTabs()
     End Sub
     '====================================================================================================================================================================================
 
@@ -130,6 +130,14 @@ Partial Public Class MainForm
         End Set
     End Property
 
+    ''' <summary>
+    ''' Switches the values shown between the project's metric and imperial units.
+    ''' </summary>
+    Private Sub ShowConverter(ByVal sender As Object, ByVal e As System.EventArgs)
+        _global.ActiveProject.Metric = Not _global.ActiveProject.Metric
+        DisplayBaseUnits = _global.ActiveProject.Metric
+    End Sub
+
     Private Sub ShowUnitsToApprpriateEnabledMode()
 
         ' rightNext must already exist (created by GenerateAppMainStatus) before this runs.
@@ -142,12 +150,12 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub SaveButtonItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        SaveDatabaseOperation()
+    Private Sub SaveButtonItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveButton.Click
+        SaveItem()
     End Sub
 
     Private Sub SaveMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        SaveDatabaseOperation()
+        SaveItem()
     End Sub
 
     Private Sub CloseButtonItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -158,24 +166,24 @@ Partial Public Class MainForm
     Private Sub PreformQuery()
 
         ' All grids get their columns before any data is bound.
-        Me.AddGridColumns(Me.MinesNPGridControl)
-        Me.AddExplosiveGridColumns(Me.ExplosivesNPGridControl)
-        Me.AddRockGridColumns(Me.RocksNPGridControl)
-        Me.AddPrimerGridColumns(Me.PrimersNPGridControl)
-        Me.AddDetonatorGridColumns(Me.DetonatorsNPGridControl)
-        Me.AddDrillRigGridColumns(Me.DrillRigsNPGridControl)
+        Me.SetupMinesGrid(Me.MinesNPGridControl)
+        Me.SetupExplosivesGrid(Me.ExplosivesNPGridControl)
+        Me.SetupRocksGrid(Me.RocksNPGridControl)
+        Me.SetupPrimersGrid(Me.PrimersNPGridControl)
+        Me.SetupDetonatorsGrid(Me.DetonatorsNPGridControl)
+        Me.SetupDrillRigsGrid(Me.DrillRigsNPGridControl)
 
         ' Each DirectCast throws InvalidCastException if the repository property is not the
         ' matching IRepository(Of T).
-        DisplayNavigationBarData(Me.MinesNPGridControl, DirectCast(Me.m_CompressFRSRepo.Mines, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Mine)))
+        q.EnumerableEx.Grid_Refill(Me.MinesNPGridControl, DirectCast(Me.m_CompressFRSRepo.Mines, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Mine)))
 
-        DisplayNavigationBarData(Me.ExplosivesNPGridControl, DirectCast(Me.m_CompressFRSRepo.Explosives, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Explosive)))
+        q.EnumerableEx.Grid_Refill(Me.ExplosivesNPGridControl, DirectCast(Me.m_CompressFRSRepo.Explosives, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Explosive)))
 
-        DisplayNavigationBarData(Me.RocksNPGridControl, DirectCast(Me.m_CompressFRSRepo.Rocks, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Rock)))
+        q.EnumerableEx.Grid_Refill(Me.RocksNPGridControl, DirectCast(Me.m_CompressFRSRepo.Rocks, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Rock)))
 
-        DisplayNavigationBarData(Me.PrimersNPGridControl, DirectCast(Me.m_CompressFRSRepo.Primers, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Primer)))
-        DisplayNavigationBarData(Me.DetonatorsNPGridControl, DirectCast(Me.m_CompressFRSRepo.Detonators, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Detonator)))
-        DisplayNavigationBarData(Me.DrillRigsNPGridControl, DirectCast(Me.m_CompressFRSRepo.DrillRigs, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.DrillRig)))
+        q.EnumerableEx.Grid_Refill(Me.PrimersNPGridControl, DirectCast(Me.m_CompressFRSRepo.Primers, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Primer)))
+        q.EnumerableEx.Grid_Refill(Me.DetonatorsNPGridControl, DirectCast(Me.m_CompressFRSRepo.Detonators, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Detonator)))
+        q.EnumerableEx.Grid_Refill(Me.DrillRigsNPGridControl, DirectCast(Me.m_CompressFRSRepo.DrillRigs, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.DrillRig)))
 
     End Sub
 #End Region
@@ -190,7 +198,7 @@ Partial Public Class MainForm
         If grid IsNot Nothing Then
             ' Each call attaches another BeforeEdit handler. PreformQuery calls this once, for the
             ' mines grid.
-            AddHandler grid.BeforeEdit, AddressOf grid_BeforeEdit
+            AddHandler grid.BeforeEdit, AddressOf OnGridBeforeEdit
             grid.AddBindingColumn(My.Resources.UI_Strings.str_ID1, My.Resources.UI_Strings.str_ID1, True, False, alignmentLeft, alignmentRight, True)
             grid.AddBindingColumn(My.Resources.UI_Strings.str_Name1, My.Resources.UI_Strings.str_Name1, True, True, alignmentLeft, alignmentRight, True)
 

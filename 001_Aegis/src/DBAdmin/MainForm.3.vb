@@ -136,7 +136,7 @@ Partial Public Class MainForm
 		' Gives the editor the grid it was opened from.
 		mineForm.GridControl = Me.MinesNPGridControl
 
-		aaqt(mineForm)
+		OpenDocumentTab(mineForm)
 	End Sub
 
 	Private Sub OpenItemForm(ByVal explosiveItem As UUBase.Common.Core.Explosive)
@@ -146,7 +146,7 @@ Partial Public Class MainForm
 			explosiveForm.DisplayItem = explosiveItem
 			explosiveForm.DisplayBaseUnits = DisplayBaseUnits
 			explosiveForm.GridControl = Me.ExplosivesNPGridControl
-			aaqt(explosiveForm)
+			OpenDocumentTab(explosiveForm)
 		End If
 	End Sub
 
@@ -159,7 +159,7 @@ Partial Public Class MainForm
 		oreForm.DisplayItem = rockItem
 		oreForm.DisplayBaseUnits = DisplayBaseUnits
 		oreForm.GridControl = Me.RocksNPGridControl
-		aaqt(oreForm)
+		OpenDocumentTab(oreForm)
 	End Sub
 
 	Private Sub OpenItemForm(ByVal primerItem As UUBase.Common.Core.Primer)
@@ -171,7 +171,7 @@ Partial Public Class MainForm
 		primerForm.DisplayItem = primerItem
 		primerForm.DisplayBaseUnits = DisplayBaseUnits
 		primerForm.GridControl = Me.PrimersNPGridControl
-		aaqt(primerForm)
+		OpenDocumentTab(primerForm)
 	End Sub
 
 	Private Sub OpenItemForm(ByVal detonatorItem As UUBase.Common.Core.Detonator)
@@ -183,7 +183,7 @@ Partial Public Class MainForm
 		detonatorForm.DisplayItem = detonatorItem
 		detonatorForm.DisplayBaseUnits = DisplayBaseUnits
 		detonatorForm.GridControl = Me.DetonatorsNPGridControl
-		aaqt(detonatorForm)
+		OpenDocumentTab(detonatorForm)
 	End Sub
 
 	Private Sub OpenItemForm(ByVal drillRigItem As UUBase.Common.Core.DrillRig)
@@ -217,7 +217,7 @@ Partial Public Class MainForm
 			End If
 		End If
 
-		aaqt(drillForm)
+		OpenDocumentTab(drillForm)
 	End Sub
 
 	''' <summary>

@@ -15,11 +15,11 @@ Partial Public Class MainForm
     ''' Documents in floating bars never become active here; only a docked bar's tab updates the
     ''' form. The Close All button is refreshed on both activation and deactivation.
     ''' </summary>
-    Private Sub DotNetBarManager1_ActiveDockContainerChanged(ctl As Object, e As DevComponents.DotNetBar.ActiveDockContainerChangedEventArgs)
+    Private Sub DotNetBarManager1_ActiveDockContainerChanged(ctl As Object, e As DevComponents.DotNetBar.ActiveDockContainerChangedEventArgs) Handles DotNetBarManager1.ActiveDockContainerChanged
 
         If Not e Is Nothing Then
             Dim activeDocument As ITabbedDocument = Nothing
-            btn_close_all.Enabled = OpenDocumentCount() > 0
+            btn_close_all.Enabled = CountOpenDocuments() > 0
 
             If (e.IsActive) Then
 
@@ -38,13 +38,13 @@ Partial Public Class MainForm
             ' UpdateForm runs before the grid selection, so the form already reflects this
             ' document when the selection moves to its item.
             If activeDocument IsNot Nothing Then
-                UpdateForm(activeDocument)
+                EnableExport(activeDocument)
                 activeDocument.GridControl.SelectElement(activeDocument.DisplayItem)
             End If
         End If
 
     End Sub
-    Private Sub DotNetBarManager1_DockTabClosing(sender As System.Object, e As DevComponents.DotNetBar.DockTabClosingEventArgs)
+    Private Sub DotNetBarManager1_DockTabClosing(sender As System.Object, e As DevComponents.DotNetBar.DockTabClosingEventArgs) Handles DotNetBarManager1.DockTabClosing
 
         If e.DockContainerItem IsNot Nothing Then
 
@@ -72,7 +72,7 @@ Partial Public Class MainForm
         ' This is set even when there is no container item, so the tab is always removed.
         e.RemoveDockTab = True
     End Sub
-    Private Sub DotNetBarManager1_DockTabChange(sender As System.Object, e As DevComponents.DotNetBar.DockTabChangeEventArgs)
+    Private Sub DotNetBarManager1_DockTabChange(sender As System.Object, e As DevComponents.DotNetBar.DockTabChangeEventArgs) Handles DotNetBarManager1.DockTabChange
 
         If Not e.OldTab Is Nothing Then
             ' The old tab is deactivated before the new one is activated, so the new document's
@@ -97,9 +97,9 @@ Partial Public Class MainForm
     Private Sub RefreshDockState()
         If DotNetBarManager1.Bars.Count = 0 Then
             ' With no bars left, the form is cleared rather than left showing a closed document.
-            UpdateForm(Nothing)
+            EnableExport(Nothing)
         End If
-        btn_close_all.Enabled = OpenDocumentCount() > 0
+        btn_close_all.Enabled = CountOpenDocuments() > 0
     End Sub
     Private Function AddItem(Of T As ICoreEntity)(ByVal Name As String, ByVal repo As IRepository(Of T)) As T
 
@@ -111,7 +111,7 @@ Partial Public Class MainForm
         Return repo.GetNewItem()
 
     End Function
-    Private Sub Mines_NPG_ContextMenuStrip_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs)
+    Private Sub Mines_NPG_ContextMenuStrip_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles MinesContextMenuStrip.Opening
 
         Dim HasSelectedElements As Boolean = MinesNPGridControl.SelectedElements.Count > 0
 
@@ -122,38 +122,38 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub MinesAddToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles MinesAddToolStripMenuItem.Click
-        Dim newMine As Mine
+        Dim newMine As UUBase.Common.Core.Mine
 
-        newMine = AddItem(Of Mine)(My.Resources.UI_Strings.str_New_Mine, square.Mines)
+        newMine = AddItem(Of UUBase.Common.Core.Mine)(My.Resources.UI_Strings.str_New_Mine, square.Mines)
         ' The item is added before the grid is rebound, so it is present when it is selected and
         ' shown.
         square.Mines.Add(newMine)
-        GridHelper.Setup(Of Mine)(MinesNPGridControl, square.Mines)
+        q.EnumerableEx.Grid_Refill(MinesNPGridControl, square.Mines)
         MinesNPGridControl.SelectElement(newMine)
-        ShowItem(newMine)
+        OpenItemForm(newMine)
 
     End Sub
     Private Sub MinesDeleteToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles MinesDeleteToolStripMenuItem.Click
         Dim elements = MinesNPGridControl.SelectedElements
 
-        For Each elem As Mine In elements
+        For Each elem As UUBase.Common.Core.Mine In elements
             ' Editors for the item are closed before it leaves the repository.
-            CloseAssociatedControls(elem)
+            CloseItemForm(elem)
             square.Mines.Remove(elem)
         Next
-        GridHelper.Setup(Of Mine)(MinesNPGridControl, square.Mines)
+        q.EnumerableEx.Grid_Refill(MinesNPGridControl, square.Mines)
 
     End Sub
-    Private Sub MinesExportToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub MinesExportToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles MinesExportToolStripMenuItem.Click
 
         Dim l = MinesNPGridControl.SelectedElements
         Dim extName = String.Format(My.Resources.UI_Strings.str_Mine_Data_File, ProjectConstants.MineFileExtension)
 
-        For Each item As Mine In l
+        For Each item As UUBase.Common.Core.Mine In l
             ' One save dialog opens per selected mine. A cancelled dialog returns an empty path
             ' and skips only that mine.
             Dim a = Aegis.Common.UserPrompts.SaveFileDialogPrompt(Me, My.Resources.UI_Strings.str_Export_Mine_As, extName, item.Name)
-            If Not String.IsNullOrEmpty(a) Then ExportItemIntoFile(item, a)
+            If Not String.IsNullOrEmpty(a) Then Export(item, a)
         Next
 
     End Sub
@@ -167,25 +167,25 @@ Partial Public Class MainForm
     End Sub
     Private Sub ExplosivesAddToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ExplosivesAddToolStripMenuItem.Click
 
-        Dim newExplosive As Explosive
+        Dim newExplosive As UUBase.Common.Core.Explosive
 
-        newExplosive = AddItem(Of Explosive)(My.Resources.UI_Strings.str_explosive1, square.Explosives)
+        newExplosive = AddItem(Of UUBase.Common.Core.Explosive)(My.Resources.UI_Strings.str_explosive1, square.Explosives)
         square.Explosives.Add(newExplosive)
 
 
-        GridHelper.Setup(Of Explosive)(ExplosivesNPGridControl, square.Explosives)
+        q.EnumerableEx.Grid_Refill(ExplosivesNPGridControl, square.Explosives)
         ExplosivesNPGridControl.SelectElement(newExplosive)
-        ShowItem(newExplosive)
+        OpenItemForm(newExplosive)
 
     End Sub
-    Private Sub ExplosivesExportToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ExplosivesExportToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ExplosivesExportToolStripMenuItem.Click
 
         Dim l = ExplosivesNPGridControl.SelectedElements
         Dim extName = String.Format(My.Resources.UI_Strings.str_Explosive_Data_File, ProjectConstants.ExplosiveFileExtension)
-        For Each item As Explosive In l
+        For Each item As UUBase.Common.Core.Explosive In l
             ' One save dialog opens per selected explosive. An empty path skips that explosive.
             Dim a = Aegis.Common.UserPrompts.SaveFileDialogPrompt(Me, My.Resources.UI_Strings.str_Export_Explosive_As, extName, item.Name)
-            If Not String.IsNullOrEmpty(a) Then ExportItemIntoFile(item, a)
+            If Not String.IsNullOrEmpty(a) Then Export(item, a)
         Next
 
     End Sub
@@ -193,12 +193,12 @@ Partial Public Class MainForm
 
         Dim l = ExplosivesNPGridControl.SelectedElements
 
-        For Each elem As Explosive In l
+        For Each elem As UUBase.Common.Core.Explosive In l
             ' Editors for the explosive are closed before it is removed.
-            CloseAssociatedControls(elem)
+            CloseItemForm(elem)
             square.Explosives.Remove(elem)
         Next
-        GridHelper.Setup(Of Explosive)(ExplosivesNPGridControl, square.Explosives)
+        q.EnumerableEx.Grid_Refill(ExplosivesNPGridControl, square.Explosives)
         ExplosivesNPGridControl.Refresh()
 
     End Sub
@@ -207,15 +207,15 @@ Partial Public Class MainForm
         Dim l = ExplosivesNPGridControl.SelectedElements
 
         For Each elem In l
-            Dim idx As PersistableRepository(Of Explosive)
+            Dim idx As PersistableRepository(Of UUBase.Common.Core.Explosive)
 
             idx = square.Explosives
-            Dim exp As Explosive
+            Dim exp As UUBase.Common.Core.Explosive
 
             ' The maximum is taken again on each pass, so clones receive successive ids. For
             ' example, with ids 3, 5 and 7, two clones get 8 and then 9. Max throws on an empty
             ' sequence.
-            exp = CloneItem(Of Explosive)(CType(elem, Explosive), idx.Items().Select(Function(o) o.Id).Max() + 1)
+            exp = CloneWithNewID(CType(elem, UUBase.Common.Core.Explosive), idx.Items().Select(Function(o) o.UniqueID).Max() + 1)
 
             ' A clone is added only when CloneItem returns an item.
             If exp IsNot Nothing Then
@@ -224,11 +224,11 @@ Partial Public Class MainForm
 
 
         Next
-        GridHelper.Setup(Of Explosive)(ExplosivesNPGridControl, square.Explosives)
+        q.EnumerableEx.Grid_Refill(ExplosivesNPGridControl, square.Explosives)
 
 
     End Sub
-    Private Sub Rocks_NPG_ContextMenuStrip_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs)
+    Private Sub Rocks_NPG_ContextMenuStrip_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles RocksContextMenuStrip.Opening
 
         Dim HasSelectedElements As Boolean = RocksNPGridControl.SelectedElements.Count > 0
 
@@ -243,9 +243,9 @@ Partial Public Class MainForm
         newRock = AddItem(Of Rock)(My.Resources.UI_Strings.str_Rock, square.Rocks)
         square.Rocks.Add(newRock)
 
-        GridHelper.Setup(Of Rock)(RocksNPGridControl, square.Rocks)
+        q.EnumerableEx.Grid_Refill(RocksNPGridControl, square.Rocks)
         RocksNPGridControl.SelectElement(newRock)
-        ShowItem(newRock)
+        OpenItemForm(newRock)
 
     End Sub
     Private Sub RocksExportToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles RocksExportToolStripMenuItem.Click
@@ -256,7 +256,7 @@ Partial Public Class MainForm
         For Each item As Rock In l
             ' One save dialog opens per selected rock. An empty path skips that rock.
             Dim a = Aegis.Common.UserPrompts.SaveFileDialogPrompt(Me, My.Resources.UI_Strings.str_Export_Rock_As, extName, item.Name)
-            If Not String.IsNullOrEmpty(a) Then ExportItemIntoFile(item, a)
+            If Not String.IsNullOrEmpty(a) Then Export(item, a)
         Next
 
     End Sub

@@ -47,12 +47,12 @@ Namespace DBAdmin
             Dim items = DrillRigsNPGridControl.SelectedElements
             For Each rig As DrillRig In items
                 ' Each rig goes through DeleteDrillRig before it leaves the repository.
-                DeleteDrillRig(rig)
+                CloseItemForm(rig)
                 RepositoryService.DrillRigs.Remove(rig)
             Next
 
             ' The grid is rebound once, after every selected rig has been removed.
-            DrillRigsNPGridControl.Update(RepositoryService.DrillRigs)
+            q.EnumerableEx.Grid_Refill(DrillRigsNPGridControl, RepositoryService.DrillRigs)
             DrillRigsNPGridControl.Refresh()
         End Sub
 
@@ -82,8 +82,16 @@ Namespace DBAdmin
                 If newDrillRig IsNot Nothing Then repository.Add(newDrillRig)
             Next
 
-            DrillRigsNPGridControl.Update(RepositoryService.DrillRigs)
+            q.EnumerableEx.Grid_Refill(DrillRigsNPGridControl, RepositoryService.DrillRigs)
         End Sub
+
+        ''' <summary>
+        ''' True when the licence the program holds allows the module's commands. The database
+        ''' commands need a designer licence; without one the program runs read-only.
+        ''' </summary>
+        Private Function IsLicenseAuthorized(moduleId As ProjectConstants.ModuleIds) As Boolean
+            Return _global IsNot Nothing AndAlso Not _global.ReadOnlyMode
+        End Function
 
         ''' <summary>
         ''' Returns a copy with a changed ID text and the given unique ID, or Nothing when the item
@@ -137,7 +145,7 @@ Namespace DBAdmin
             ' Only display items that are ICoreEntity are exported from here.
             If TypeOf (doc.DisplayItem) Is ICoreEntity Then
                 Dim streamItem As ICoreEntity = doc.DisplayItem
-                Export(streamItem)
+                ExportItem(streamItem)
             End If
 
         End Sub
@@ -145,7 +153,7 @@ Namespace DBAdmin
         Private Sub ExportAllMinesMenuItem_Click(sender As Object, e As EventArgs) Handles ExportAllMinesMenuItem.Click
             Dim path = UserPrompts.BrowseFolderDialogPrompt(Me, My.Resources.UI_Strings.str_Select_the_folder_to_export_the_mines, String.Empty)
             If Not String.IsNullOrEmpty(path) Then
-                For Each item As Mine In RepositoryService.Mines.Items()
+                For Each item As UUBase.Common.Core.Mine In RepositoryService.Mines.Items()
                     ' The file name is the item's name plus the extension. Two items with the same
                     ' name map to one path, so the later export writes to the file the earlier one
                     ' wrote.
@@ -173,7 +181,7 @@ Namespace DBAdmin
         Private Sub ExportAllExplosivesMenuItem_Click(sender As Object, e As EventArgs) Handles ExportAllExplosivesMenuItem.Click
             Dim path = UserPrompts.BrowseFolderDialogPrompt(Me, My.Resources.UI_Strings.str_Select_the_folder_to_export_the1, String.Empty)
             If Not String.IsNullOrEmpty(path) Then
-                For Each item As Explosive In RepositoryService.Explosives.Items()
+                For Each item As UUBase.Common.Core.Explosive In RepositoryService.Explosives.Items()
                     Dim filename As String = String.Format("{0}{1}", item.Name, ProjectConstants.ExplosiveFileExtension)
                     Export(item, IO.Path.Combine(path, filename))
                 Next
@@ -183,7 +191,7 @@ Namespace DBAdmin
         End Sub
 
 
-        Private Sub ExportAllRocksMenuItem_Click(sender As Object, e As EventArgs)
+        Private Sub ExportAllRocksMenuItem_Click(sender As Object, e As EventArgs) Handles ExportAllRocksMenuItem.Click
             Dim path = UserPrompts.BrowseFolderDialogPrompt(Me, My.Resources.UI_Strings.str_Select_the_folder_to_export_the_rocks, String.Empty)
             If Not String.IsNullOrEmpty(path) Then
                 For Each item As Rock In RepositoryService.Rocks.Items()
@@ -199,7 +207,7 @@ Namespace DBAdmin
         Private Sub ExportAllPrimersMenuItem_Click(sender As Object, e As EventArgs) Handles ExportAllPrimersMenuItem.Click
             Dim path = UserPrompts.BrowseFolderDialogPrompt(Me, My.Resources.UI_Strings.str_Select_the_folder_to_export_the2, String.Empty)
             If Not String.IsNullOrEmpty(path) Then
-                For Each item As Primer In RepositoryService.Primers.Items()
+                For Each item As UUBase.Common.Core.Primer In RepositoryService.Primers.Items()
                     Dim filename As String = String.Format("{0}{1}", item.Name, ProjectConstants.PrimerFileExtension)
                     Export(item, IO.Path.Combine(path, filename))
                 Next
@@ -211,7 +219,7 @@ Namespace DBAdmin
         Private Sub ExportAllDetonatorsMenuItem_Click(sender As Object, e As EventArgs) Handles ExportAllDetonatorsMenuItem.Click
             Dim path = UserPrompts.BrowseFolderDialogPrompt(Me, My.Resources.UI_Strings.str_Select_the_folder_to_export_the3, String.Empty)
             If Not String.IsNullOrEmpty(path) Then
-                For Each item As Detonator In RepositoryService.Detonators.Items()
+                For Each item As UUBase.Common.Core.Detonator In RepositoryService.Detonators.Items()
                     Dim filename As String = String.Format("{0}{1}", item.Name, ProjectConstants.DetonatorFileExtension)
                     Export(item, IO.Path.Combine(path, filename))
                 Next
@@ -230,7 +238,7 @@ Namespace DBAdmin
             End If
         End Sub
 
-        Private Sub ExportAllRotationConventionsMenuItem_Click(sender As Object, e As EventArgs)
+        Private Sub ExportAllRotationConventionsMenuItem_Click(sender As Object, e As EventArgs) Handles ExportAllRotationConventionsMenuItem.Click
             ExportAllConverters(My.Resources.UI_Strings.str_Select_the_folder_to_export_all, _global.RotationConventions)
         End Sub
 

@@ -1,4 +1,4 @@
-Imports ProjectConstants
+Imports Aegis.ProjectConstants
 Imports Stroma.Grid
 Imports System.IO
 Imports System.IO.Compression
@@ -91,7 +91,7 @@ Partial Public Class MainForm
 		' Disposing the GZipStream also closes the FileStream it wraps. FileMode.Create overwrites
 		' an existing file of the same name.
 		Using gzs As New GZipStream(New FileStream(filename, FileMode.Create), CompressionMode.Compress)
-			item.Write(gzs, Global.calmeZo.Aegis.Base.Version.Current)
+			item.Write(gzs, Global.calmeZo.Aegis.Base.Version.MostRecent)
 		End Using
 	End Sub
 	''' <summary>
@@ -111,7 +111,7 @@ Partial Public Class MainForm
 
 		If item IsNot Nothing Then
 			repository.Add(item)
-			UserControlHelper.DisplayItems(grid, repository)
+			q.EnumerableEx.Grid_Refill(grid, repository)
 		End If
 	End Sub
 #End Region
@@ -217,14 +217,14 @@ Partial Public Class MainForm
 	Private Sub PrintPreview(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintButton.Click
 		PrintPreview()
 	End Sub
-	Private Sub PrintPreviewItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub PrintPreviewItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintPreviewMenuItem.Click
 		PrintPreview()
 	End Sub
 	Private Sub PrintPreview()
 		' Requires an active project, because its header supplies the CreatedBy text.
 		PrintHelper.DisplayPrintPreview(PrintHelper.CreatePrintableFormDocument(Me, _global.ActiveProject.Header.CreatedBy))
 	End Sub
-	Private Sub ScreenCapture(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub ScreenCapture(ByVal sender As Object, ByVal e As System.EventArgs) Handles CopyToClipboardMenuItem.Click
 		ScreenCapture()
 	End Sub
 	Private Sub ScreenCapture()
@@ -257,29 +257,33 @@ Partial Public Class MainForm
 			_statusTimer.Start()
 		End If
 	End Sub
+	Private Sub StatusToolStripClear(ByVal sender As Object, ByVal e As System.EventArgs)
+		_statusTimer.Stop()
+		MainStatusLabel.Text = String.Empty
+	End Sub
 #End Region
 
 #Region " Environment Properties Normalised to Base Units "
 	Private Sub SetSetDefaultEntries()
 		If _global.ActiveProject Is Nothing Then Exit Sub
 		If SetSet(_rfService.Rocks, _global.ActiveProject.Ore) Then
-			UserControlHelper.DisplayItems(RocksNPGridControl, _rfService.Rocks)
+			q.EnumerableEx.Grid_Refill(RocksNPGridControl, _rfService.Rocks)
 		End If
 		' When Ore and HostRock are equal, the first call has already added the rock, so this call
 		' adds no duplicate.
 		If SetSet(_rfService.Rocks, _global.ActiveProject.HostRock) Then
-			UserControlHelper.DisplayItems(RocksNPGridControl, _rfService.Rocks)
+			q.EnumerableEx.Grid_Refill(RocksNPGridControl, _rfService.Rocks)
 		End If
 		' AndAlso skips SetSet when there are no loading parameters.
 		If _global.ActiveProject.LoadingParameters IsNot Nothing AndAlso SetSet(_rfService.Explosives, _global.ActiveProject.LoadingParameters.Explosive) Then
-			UserControlHelper.DisplayItems(ExplosivesNPGridControl, _rfService.Explosives)
+			q.EnumerableEx.Grid_Refill(ExplosivesNPGridControl, _rfService.Explosives)
 		End If
 		If _global.ActiveProject.PrimingParameters IsNot Nothing Then
 			If SetSet(_rfService.Primers, _global.ActiveProject.PrimingParameters.Primer) Then
-				UserControlHelper.DisplayItems(PrimersNPGridControl, _rfService.Primers)
+				q.EnumerableEx.Grid_Refill(PrimersNPGridControl, _rfService.Primers)
 			End If
 			If SetSet(_rfService.Detonators, _global.ActiveProject.PrimingParameters.Detonator) Then
-				UserControlHelper.DisplayItems(DetonatorsNPGridControl, _rfService.Detonators)
+				q.EnumerableEx.Grid_Refill(DetonatorsNPGridControl, _rfService.Detonators)
 			End If
 		End If
 	End Sub
@@ -287,7 +291,7 @@ Partial Public Class MainForm
 	''' isUnique becomes True when any stored item Equals the candidate, so only unmatched items are
 	''' added. True means the repository grew and its grid needs redisplaying.
 	''' </summary>
-	Private Function SetSet(Of T As {UUBase.Common.Core.Interfaces.ICoreEntity, UUBase.Common.Core.Interfaces.IUnique, UUBase.Common.Core.Interfaces.IModifyUnique, UUBase.Common.Core.Interfaces.IStreamable, UUBase.Common.Core.Interfaces.IDirty, New})(ByVal repo As UUBase.Data.Core.PersistableRepository(Of T), ByVal item As T) As Boolean
+	Private Function SetSet(Of T As {ICloneable, UUBase.Common.Core.Interfaces.ICoreEntity, UUBase.Common.Core.Interfaces.IUnique, UUBase.Common.Core.Interfaces.IModifyUnique, UUBase.Common.Core.Interfaces.IStreamable, UUBase.Common.Core.Interfaces.IDirty, New})(ByVal repo As UUBase.Data.Core.PersistableRepository(Of T), ByVal item As T) As Boolean
 		If item Is Nothing Then Return False
 
 		Dim isUnique As Boolean = False
@@ -313,11 +317,11 @@ Partial Public Class MainForm
 	End Sub
 #End Region
 	Private Sub OnClose(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
-		SaveChanges()
+		SaveItem()
 
 	End Sub
 	Private Sub btn_help_Click(sender As Object, e As EventArgs) Handles btn_help.Click
-		SaveChanges()
+		SaveItem()
 	End Sub
 End Class
 End Namespace

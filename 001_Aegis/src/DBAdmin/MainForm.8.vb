@@ -23,22 +23,22 @@ Partial Public Class MainForm
                     Dim guid As ICoreEntity = doc.DisplayItem
 
                     ' The first matching type wins.
-                    If TypeOf guid Is Mine Then
+                    If TypeOf guid Is UUBase.Common.Core.Mine Then
                         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_MINES_WINDOW)
                         Exit Sub
                     ElseIf TypeOf guid Is Supplier Then
                         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_SUPPLIERS_WINDOW)
                         Exit Sub
-                    ElseIf TypeOf guid Is Explosive Then
+                    ElseIf TypeOf guid Is UUBase.Common.Core.Explosive Then
                         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_EXPLOSIVE_WINDOW)
                         Exit Sub
                     ElseIf TypeOf guid Is Rock Then
                         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_ROCKS_WINDOW)
                         Exit Sub
-                    ElseIf TypeOf guid Is Detonator Then
+                    ElseIf TypeOf guid Is UUBase.Common.Core.Detonator Then
                         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_DETONATORS_WINDOW)
                         Exit Sub
-                    ElseIf TypeOf guid Is Primer Then
+                    ElseIf TypeOf guid Is UUBase.Common.Core.Primer Then
                         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_PRIMERS_WINDOW)
                         Exit Sub
                     ElseIf TypeOf guid Is DrillRig Then
@@ -62,6 +62,10 @@ Partial Public Class MainForm
         Me.Close()
     End Sub
 
+    Private Sub btn_close_all_Click(sender As Object, e As EventArgs) Handles btn_close_all.Click
+        CloseAllDockTabs()
+    End Sub
+
     Private Sub CloseAllDockTabs()
         Dim _current_bar As Bar
         Dim _container_item As DockContainerItem
@@ -82,6 +86,15 @@ Partial Public Class MainForm
 
         ' there are no more docked windows
         DisposeCurrentPlugins()
+    End Sub
+
+    ''' <summary>
+    ''' Closes the editor forms that the closed tabs held.
+    ''' </summary>
+    Private Sub DisposeCurrentPlugins()
+        For Each child As Form In MdiChildren
+            child.Close()
+        Next
     End Sub
 
     ''' <summary>

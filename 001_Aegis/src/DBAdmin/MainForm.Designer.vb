@@ -486,7 +486,7 @@ Partial Class MainForm
         Me.MinesNPGridControl.DefaultRowHeight = 0
         Me.MinesNPGridControl.DisplayBaseUnits = False
         resources.ApplyResources(Me.MinesNPGridControl, "MinesNPGridControl")
-        Me.MinesNPGridControl.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.Vertical
+        Me.MinesNPGridControl.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.VerticalOnly
         Me.MinesNPGridControl.GridTitle = Nothing
         Me.MinesNPGridControl.HScrollOffset = 0
         Me.MinesNPGridControl.InitialActiveRow = DevComponents.DotNetBar.SuperGrid.RelativeRow.FirstRow
@@ -599,7 +599,7 @@ Partial Class MainForm
         Me.ExplosivesNPGridControl.DefaultRowHeight = 0
         Me.ExplosivesNPGridControl.DisplayBaseUnits = False
         resources.ApplyResources(Me.ExplosivesNPGridControl, "ExplosivesNPGridControl")
-        Me.ExplosivesNPGridControl.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.Vertical
+        Me.ExplosivesNPGridControl.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.VerticalOnly
         Me.ExplosivesNPGridControl.GridTitle = Nothing
         Me.ExplosivesNPGridControl.HScrollOffset = 0
         Me.ExplosivesNPGridControl.InitialActiveRow = DevComponents.DotNetBar.SuperGrid.RelativeRow.FirstRow
@@ -643,7 +643,7 @@ Partial Class MainForm
         Me.DrillRigsNPGridControl.DefaultRowHeight = 0
         Me.DrillRigsNPGridControl.DisplayBaseUnits = False
         resources.ApplyResources(Me.DrillRigsNPGridControl, "DrillRigsNPGridControl")
-        Me.DrillRigsNPGridControl.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.Vertical
+        Me.DrillRigsNPGridControl.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.VerticalOnly
         Me.DrillRigsNPGridControl.GridTitle = Nothing
         Me.DrillRigsNPGridControl.HScrollOffset = 0
         Me.DrillRigsNPGridControl.InitialActiveRow = DevComponents.DotNetBar.SuperGrid.RelativeRow.FirstRow
@@ -686,7 +686,7 @@ Partial Class MainForm
         Me.RocksNPGridControl.DefaultRowHeight = 0
         Me.RocksNPGridControl.DisplayBaseUnits = False
         resources.ApplyResources(Me.RocksNPGridControl, "RocksNPGridControl")
-        Me.RocksNPGridControl.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.Vertical
+        Me.RocksNPGridControl.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.VerticalOnly
         Me.RocksNPGridControl.GridTitle = Nothing
         Me.RocksNPGridControl.HScrollOffset = 0
         Me.RocksNPGridControl.InitialActiveRow = DevComponents.DotNetBar.SuperGrid.RelativeRow.FirstRow
@@ -729,7 +729,7 @@ Partial Class MainForm
         Me.DetonatorsNPGridControl.DefaultRowHeight = 0
         Me.DetonatorsNPGridControl.DisplayBaseUnits = False
         resources.ApplyResources(Me.DetonatorsNPGridControl, "DetonatorsNPGridControl")
-        Me.DetonatorsNPGridControl.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.Vertical
+        Me.DetonatorsNPGridControl.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.VerticalOnly
         Me.DetonatorsNPGridControl.GridTitle = Nothing
         Me.DetonatorsNPGridControl.HScrollOffset = 0
         Me.DetonatorsNPGridControl.InitialActiveRow = DevComponents.DotNetBar.SuperGrid.RelativeRow.FirstRow
@@ -772,7 +772,7 @@ Partial Class MainForm
         Me.PrimersNPGridControl.DefaultRowHeight = 0
         Me.PrimersNPGridControl.DisplayBaseUnits = False
         resources.ApplyResources(Me.PrimersNPGridControl, "PrimersNPGridControl")
-        Me.PrimersNPGridControl.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.Vertical
+        Me.PrimersNPGridControl.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.VerticalOnly
         Me.PrimersNPGridControl.GridTitle = Nothing
         Me.PrimersNPGridControl.HScrollOffset = 0
         Me.PrimersNPGridControl.InitialActiveRow = DevComponents.DotNetBar.SuperGrid.RelativeRow.FirstRow

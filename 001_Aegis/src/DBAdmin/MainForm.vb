@@ -98,7 +98,47 @@ Partial Public Class MainForm
     ''' </summary>
     Public RepositoryChanged As Boolean
 
+    Private GUIDLabel As ToolStripStatusLabel
+    Private _gridToDisplay As GridToDisplay
+    Private _itemToDisplay As Object
+
 #End Region
+
+    ''' <summary>
+    ''' Opens the database window on the repository, with the mines' grid shown.
+    ''' </summary>
+    Public Sub New(ByVal globalSettings As GlobalSettings, ByVal repository As UUBase.Data.Core.Files.CompressedFlatFileRepositoryService)
+        Me.New(globalSettings, repository, GridToDisplay.Mine, Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' Opens the database window on the repository with the grid of one kind shown and, when an
+    ''' item is given, its editor open.
+    ''' </summary>
+    Public Sub New(ByVal globalSettings As GlobalSettings, ByVal repository As UUBase.Data.Core.Files.CompressedFlatFileRepositoryService, ByVal grid As GridToDisplay, ByVal item As Object)
+        InitializeComponent()
+        _global = globalSettings
+        ' The pieces of this form name the one repository under several names.
+        Me.Repository = repository : m_CompressFRSRepo = repository : aapd = repository : square = repository
+        flatFileRepositoryService = repository : RepositoryService = repository : _rfService = repository
+        _gridToDisplay = grid
+        _itemToDisplay = item
+        ' Editors open as document tabs, which the docking manager makes from MDI children.
+        DotNetBarManager1.EnableMdiFormDocking = True
+        ' The designer leaves these menus on no grid.
+        RocksNPGridControl.ContextMenuStrip = RocksContextMenuStrip
+        PrimersNPGridControl.ContextMenuStrip = PrimersContextMenuStrip
+        DetonatorsNPGridControl.ContextMenuStrip = DetonatorsContextMenuStrip
+    End Sub
+
+    Private Sub MainForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        GenerateAppMainStatus(MainStatusStrip)
+        DisplayBaseUnits = _global.ActiveProject.Metric
+        PreformQuery()
+        Dim buttons() As ButtonItem = {MinesNavigationButton, Nothing, ExplosivesNavigationButton, RocksNavigationButton, PrimersNavigationButton, DetonatorsNavigationButton, DrillRigsNavigationButton}
+        If buttons(_gridToDisplay) IsNot Nothing Then buttons(_gridToDisplay).Checked = True
+        If _itemToDisplay IsNot Nothing Then OnGridBeforeEdit(Me, New Stroma.Grid.BeforeEditEventArgs(_itemToDisplay, Nothing, Nothing))
+    End Sub
 
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _

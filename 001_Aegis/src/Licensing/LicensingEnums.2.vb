@@ -2,7 +2,7 @@ Namespace Licensing
 ''' <summary>
 ''' Enum members to be used as key to get correct string for combobox
 ''' </summary>
-Public Module LicensingEnums
+Partial Public Module LicensingEnums
 
     ''' <summary>
     ''' Powers of two so modules combine with Or, e.g. Designer Or Analyzer = 3; None (0) means no

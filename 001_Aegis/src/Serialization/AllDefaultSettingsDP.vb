@@ -3,6 +3,23 @@ Imports Aegis.Settings.NewProjectSettings.RingSetLevelDisplaySettings.RingView.R
 
 Namespace Serialization
     Partial Public Class RingViewRemoteDrillingDisplaySettingsDP
+
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As RingViewRemoteDrillingDisplaySettings)
+            If p Is Nothing Then Return
+            ShowBoundaries = p.ShowBoundaries
+            ShowMarkers = p.ShowMarkers
+            MarkerLineStyle = UUBase.Serialization.LineStyle2DP.GetDataPackage(p.MarkerLineStyle)
+            MarkerSize = p.MarkerSize
+            DrillingBoundaries = New List(Of RemoteDrillingBoundaryDisplaySettingsDP)
+            For Each b In p.DrillingBoundaries
+                DrillingBoundaries.Add(RemoteDrillingBoundaryDisplaySettingsDP.GetDataPackage(b))
+            Next
+        End Sub
         Public Property ShowMarkers As Boolean
         Public Property MarkerLineStyle As UUBase.Serialization.LineStyle2DP
         Public Property ShowBoundaries As Boolean
@@ -48,6 +65,16 @@ Namespace Serialization
     End Class
 
     Partial Public Class RingGlyphDisplaySettingsDP
+
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As RingGlyphDisplaySettings)
+            If p Is Nothing Then Return
+            ToeGlyphPosition = p.ToeGlyphPosition
+        End Sub
         Public Property ToeGlyphPosition As Integer
 
         Public Shared Function GetDataPackage(item As RingGlyphDisplaySettings) As RingGlyphDisplaySettingsDP
@@ -63,7 +90,7 @@ Namespace Serialization
                 ' The value is stored as a plain Integer, so any number not defined in
                 ' ToeGlyphPositions (for example 99) loads as Center instead of an undefined enum
                 ' value.
-                .ToeGlyphPosition = If([Enum].IsDefined(GetType(RingGlyphDisplaySettings.ToeGlyphPositions), dp.ToeGlyphPosition), dp.ToeGlyphPosition, RingGlyphDisplaySettings.ToeGlyphPositions.Center)
+                .ToeGlyphPosition = If([Enum].IsDefined(GetType(RingGlyphDisplaySettings.ToeGlyphPositions), dp.ToeGlyphPosition), dp.ToeGlyphPosition, RingGlyphDisplaySettings.ToeGlyphPositions.Offset)
             End With
             Return result
         End Function

@@ -1,5 +1,16 @@
 Namespace Serialization
 Partial Public Class BasicColumnDisplaySettingsDP
+
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As BasicColumnDisplaySettings)
+            If p Is Nothing Then Return
+            Identifier = p.Identifier
+            Visible = p.Visible
+        End Sub
     Public Property Visible As Boolean
     Public Property Identifier As String
 

@@ -2,6 +2,19 @@ Imports System.Xml.Serialization
 
 Namespace Serialization
 Partial Public Class BlastManagementRingViewSettingsDP
+
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As BlastManagementRingViewSettings)
+            If p Is Nothing Then Return
+            ChargeDisplaySettings = ChargePolylineDisplaySettingsDP.GetDataPackage(p.ChargeDisplaySettings)
+            ScaleSettings = ScaleOverlaySettingsDP.GetDataPackage(p.ScaleSettings)
+            GridDisplaySettings = GridDisplaySettingsDP.GetDataPackage(p.GridDisplaySettings)
+            HoleTextSettings = RingHoleNameDisplaySettingsDP.GetDataPackage(p.HoleTextSettings)
+        End Sub
   ' Properties
   Public Property ChargeDisplaySettings As ChargePolylineDisplaySettingsDP
   Public Property ScaleSettings As ScaleOverlaySettingsDP
@@ -32,6 +45,24 @@ Partial Public Class BlastManagementRingViewSettingsDP
   End Function
 End Class
 Partial Public Class BlastManagementPlanViewSettingsDP
+
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As BlastManagementPlanViewSettings)
+            If p Is Nothing Then Return
+            Compass = CompassOverlaySettingsDP.GetDataPackage(p.CompassSettings)
+            Grid = GridDisplaySettingsDP.GetDataPackage(p.GridDisplaySettings)
+            HoleDrawing = RingsetHolesColoredByMultiBlastDrawingSettingsDP.GetDataPackage(p.MultiBlastHoleDrawingSettings)
+            HolesLabelsStyle = RingsetHoleAndBlastLabelsDisplaySettingsDP.GetDataPackage(p.HolesLabelsStyle)
+            RingLabelSettings = RingNameDisplaySettingsDP.GetDataPackage(p.RingLabelSettings)
+            RingMarkerDisplaySettings = RingMarkersDisplaySettingsDP.GetDataPackage(p.RingMarkerDisplaySettings)
+            RingMarkerPositionSettings = RingMarkerScreenElementSettingsDP.GetDataPackage(p.RingMarkerPositionSettings)
+            ScaleSettings = ScaleOverlaySettingsDP.GetDataPackage(p.ScaleSettings)
+            HolePositionSettings = HolesPositioningSettingsDP.GetDataPackage(p.HolePositionSettings)
+        End Sub
   ' Properties
   Public Property Compass As CompassOverlaySettingsDP
   ''' <summary>
@@ -77,6 +108,17 @@ Partial Public Class BlastManagementPlanViewSettingsDP
   End Function
 End Class
 Partial Public Class BlastManagementFormSettingsDP
+
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As BlastManagementFormSettings)
+            If p Is Nothing Then Return
+            PlanViewSettings = BlastManagementPlanViewSettingsDP.GetDataPackage(p.PlanViewSettings)
+            RingViewSettings = BlastManagementRingViewSettingsDP.GetDataPackage(p.RingViewSettings)
+        End Sub
   ' Properties
   Public Property PlanViewSettings As BlastManagementPlanViewSettingsDP
   Public Property RingViewSettings As BlastManagementRingViewSettingsDP

@@ -2,6 +2,23 @@ Namespace Serialization
 Partial Public Class BlockModelEvaluationRingsDP
     Inherits Object
 
+    ''' <summary>An empty package, for the serializer.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>A package holding the evaluation's name, visibility and each ring's results.</summary>
+    Public Sub New(b As Aegis.BlockModelEvaluation.BlockModelEvaluationRings)
+        Evaluations = New List(Of RingMeshResultsDP)
+        If b Is Nothing Then Return
+        Name = b.Name
+        Visible = b.Visible
+        If b.Evaluations IsNot Nothing Then
+            For Each e In b.Evaluations
+                Evaluations.Add(RingMeshResultsDP.GetDataPackage(e, b.ParentScenario))
+            Next
+        End If
+    End Sub
+
 #Region " Properties "
 
     Public Property Evaluations As List(Of RingMeshResultsDP)

@@ -3,6 +3,29 @@ Imports Newtonsoft.Json
 
 Namespace Serialization
 Partial Public Class ChargeGridSettings_DP
+
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As ChargeGridSettings)
+            If p Is Nothing Then Return
+            Units = p.Units
+            DisplayMode = p.DisplayMode
+            PromptToKeepManualEdits = p.PromptToKeepManualEdits
+            ChargeLengthColumnSettings = DecimalUnitColumnDisplaySettingsDP.GetDataPackage(p.ChargeLengthColumnSettings)
+            ChargeCollarColumnSettings = DecimalUnitColumnDisplaySettingsDP.GetDataPackage(p.ChargeCollarColumnSettings)
+            ChargeToeColumnSettings = DecimalUnitColumnDisplaySettingsDP.GetDataPackage(p.ChargeToeColumnSettings)
+            ChargeIDColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.ChargeIDColumnSettings)
+            ChargeOrderIDColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.ChargeOrderIDColumnSettings)
+            ChargeExplosiveColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.ChargeExplosiveColumnSettings)
+            ChargeExplosiveIDColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.ChargeExplosiveIDColumnSettings)
+            ChargeSlotColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.ChargeSlotColumnSettings)
+            ChargeBlastColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.ChargeBlastColumnSettings)
+            ChargeDiameterColumnSettings = DecimalUnitColumnDisplaySettingsDP.GetDataPackage(p.ChargeDiameterColumnSettings)
+            ChargeHoleIDColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.ChargeHoleIDColumnSettings)
+        End Sub
     ''' <summary>
     ''' Each column has its own package: length, collar, toe and diameter columns also keep digits
     ''' and a unit, while the rest keep only visibility and an identifier.

@@ -1,5 +1,18 @@
 Namespace Serialization
 Partial Public Class DecimalColumnDisplaySettingsDP
+
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As DecimalColumnDisplaySettings)
+            If p Is Nothing Then Return
+            Identifier = p.Identifier
+            Digits = p.Digits
+            Visible = p.Visible
+            DisplayTrailingZeros = p.DisplayTrailingZeros
+        End Sub
     Public Property Digits As Integer
     Public Property Visible As Boolean
     Public Property DisplayTrailingZeros As Boolean

@@ -1,5 +1,20 @@
 Namespace Serialization
 Partial Public Class DecimalUnitColumnDisplaySettingsDP
+
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As DecimalUnitColumnDisplaySettings)
+            If p Is Nothing Then Return
+            Identifier = p.Identifier
+            UnitType = p.UnitTypeIndex
+            Unit = p.Unit
+            Digits = p.Digits
+            Visible = p.Visible
+            DisplayTrailingZeros = p.DisplayTrailingZeros
+        End Sub
     Public Property Unit As Integer
     Public Property Digits As Integer
     Public Property Visible As Boolean

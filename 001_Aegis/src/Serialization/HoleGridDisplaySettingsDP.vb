@@ -1,9 +1,42 @@
 Imports CalteNor
 Imports CalteNor.AwesomeGridEnumerations
-Imports HoleColumns = Aegis.AppStates.CATIAAppStateBlasting.BlastHoleGridStyleSettings
 
 Namespace Serialization
     Partial Public Class HoleGridDisplaySettingsDP
+
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As HoleGridDisplaySettings)
+            If p Is Nothing Then Return
+            Units = p.Units
+            PromptToKeepManualEdits = p.PromptToKeepManualEdits
+            ApperentRotationColumnSettings = DecimalColumnDisplaySettingsDP.GetDataPackage(p.ApperentRotationColumnSettings)
+            AngleFromHorizontalSettings = DecimalColumnDisplaySettingsDP.GetDataPackage(p.AngleFromHorizontalSettings)
+            CollarOffsetColumnSettings = DecimalUnitColumnDisplaySettingsDP.GetDataPackage(p.CollarOffsetColumnSettings)
+            BreakthroughColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.BreakthroughColumnSettings)
+            CollarSpacingNextColumnSettings = DecimalUnitColumnDisplaySettingsDP.GetDataPackage(p.CollarSpacingNextColumnSettings)
+            CollarSpacingPreviousColumnSettings = DecimalUnitColumnDisplaySettingsDP.GetDataPackage(p.CollarSpacingPreviousColumnSettings)
+            DiameterColumnSettings = DecimalUnitColumnDisplaySettingsDP.GetDataPackage(p.DiameterColumnSettings)
+            HorizontalPivotOffsetColumnSettings = DecimalUnitColumnDisplaySettingsDP.GetDataPackage(p.HorizontalPivotOffsetColumnSettings)
+            LengthColumnSettings = DecimalUnitColumnDisplaySettingsDP.GetDataPackage(p.LengthColumnSettings)
+            ToeOffsetColumnSettings = DecimalUnitColumnDisplaySettingsDP.GetDataPackage(p.ToeOffsetColumnSettings)
+            ToeSpacingNextColumnSettings = DecimalUnitColumnDisplaySettingsDP.GetDataPackage(p.ToeSpacingNextColumnSettings)
+            ToeSpacingPreviousColumnSettings = DecimalUnitColumnDisplaySettingsDP.GetDataPackage(p.ToeSpacingPreviousColumnSettings)
+            OrderNumberColumnSettings1 = BasicColumnDisplaySettingsDP.GetDataPackage(p.OrderNumberColumnSettings)
+            AzimuthColumnSettings = DecimalColumnDisplaySettingsDP.GetDataPackage(p.AzimuthColumnSettings)
+            RotationColumnSettings = DecimalColumnDisplaySettingsDP.GetDataPackage(p.RotationColumnSettings)
+            TiltColumnSettings = DecimalColumnDisplaySettingsDP.GetDataPackage(p.TiltColumnSettings)
+            StatusColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.StatusColumnSettings)
+            CommentColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.CommentColumnSettings)
+            IDColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.IDColumnSettings)
+            PrimingPointCountColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.PrimingPointCountColumnSettings)
+            ChargeCountColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.ChargeCountColumnSettings)
+            ExplosiveWeightColumnSettings = DecimalUnitColumnDisplaySettingsDP.GetDataPackage(p.ExplosiveWeightColumnSettings)
+            RodCountColumnSettings = DecimalColumnDisplaySettingsDP.GetDataPackage(p.RodCountColumnSettings)
+        End Sub
         ''' <summary>
         ''' Every column property declared here needs a matching Load line in LoadFromDataPackage.
         ''' Without one, that column's stored settings are kept in the package but never restored.
@@ -92,13 +125,19 @@ Namespace Serialization
             Return ret
         End Function
         ''' <summary>
-        ''' The only accepted name is the ClassName of BlastHoleGridStyleSettings, reached through
-        ''' the HoleColumns import alias.
+        ''' The name the hole grid settings were saved under before they had their own package:
+        ''' the class BlastHoleGridStyleSettings of the CATIA blasting state.
+        ''' </summary>
+        Public Const LegacyHoleGridSettingsTypeName As String = "Aegis.AppStates.CATIAAppStateBlasting.BlastHoleGridStyleSettings"
+
+        ''' <summary>
+        ''' The names accepted: this package's own and the legacy BlastHoleGridStyleSettings.
         ''' </summary>
         Public Shared Function GetAcceptableTypeNames() As String()
             Return New String() _
                     {
-                        HoleColumns.ClassName
+                        GetType(HoleGridDisplaySettingsDP).FullName,
+                        LegacyHoleGridSettingsTypeName
                     }
         End Function
 

@@ -3,6 +3,16 @@ Imports calmeZo.Aegis.SecurityStrings
 
 Namespace Serialization
     Partial Public Class HoleMarkerDisplaySettingsDP
+
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As HoleMarkerDisplaySettings)
+            If p Is Nothing Then Return
+            MarkerType = p.MarkerType
+        End Sub
         Public Property MarkerType As HoleMarkerType
         Public Shared Function GetDataPackage(item As HoleMarkerDisplaySettings) As HoleMarkerDisplaySettingsDP
             ' The constructor that takes the settings object does the copying.

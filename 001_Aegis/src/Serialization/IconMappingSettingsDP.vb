@@ -3,6 +3,21 @@ Imports UUBase.Serialization
 Namespace Serialization
 Partial Public Class IconMappingSettingsDP
 
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As IconMappingSettings)
+            If p Is Nothing Then Return
+            DefaultIcon = SVGStampDP.GetDataPackage(p.DefaultIconMapping.Icon)
+            EmptyIcon = SVGStampDP.GetDataPackage(p.EmptyIconMapping.Icon)
+            IconMappings = New List(Of SVGIconMappingDP)
+            For Each m In p.IconMappings
+                IconMappings.Add(SVGIconMappingDP.GetDataPackage(m))
+            Next
+        End Sub
+
  Public Property IconMappings As List(Of SVGIconMappingDP)
  Public Property DefaultIcon As SVGStampDP
  Public Property EmptyIcon As SVGStampDP

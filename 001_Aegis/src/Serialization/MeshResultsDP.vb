@@ -2,6 +2,20 @@ Namespace Serialization
 Partial Public Class MeshResultsDP
     Inherits Object
 
+    ''' <summary>An empty package, for the serializer.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>A package holding the mesh, its volume, tonnage, density and attributes.</summary>
+    Public Sub New(b As MeshResults)
+        If b Is Nothing Then Return
+        VolumeMesh = AegisMeshDP.GetDataPackage(b.VolumeMesh)
+        Volume = b.Volume
+        Tonnage = b.Tonnage
+        Density = b.Density
+        Attributes = b.Attributes
+    End Sub
+
 #Region "Properties"
 
     Public Property VolumeMesh As AegisMeshDP

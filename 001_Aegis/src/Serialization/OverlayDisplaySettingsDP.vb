@@ -6,6 +6,17 @@ Namespace Serialization
 
     Partial Public Class OverlayPointsDisplaySettingsDP
 
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As OverlayPointsDisplaySettings)
+            If p Is Nothing Then Return
+            CollarCentroid = PointOverlayDisplaySettingsDP.GetDataPackage(p.CollarCentroid)
+            ProjectedCollarCentroid = PointOverlayDisplaySettingsDP.GetDataPackage(p.ProjectedCollarCentroid)
+        End Sub
+
         Public Property CollarCentroid As PointOverlayDisplaySettingsDP
 
         Public Property ProjectedCollarCentroid As PointOverlayDisplaySettingsDP
@@ -42,6 +53,18 @@ Namespace Serialization
 
     Partial Public Class PointOverlayDisplaySettingsDP
 
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As PointOverlayDisplaySettings)
+            If p Is Nothing Then Return
+            Visible = p.Visible
+            CrossLineLength = p.CrossLineLength
+            CrossLineStyle = UUBase.Serialization.LineStyle2DP.GetDataPackage(p.CrossLineStyle)
+        End Sub
+
         Public Property CrossLineLength As Double
 
         Public Property CrossLineStyle As UUBase.Serialization.LineStyle2DP
@@ -74,6 +97,24 @@ Namespace Serialization
     End Class
 
     Partial Public Class CircleOverlayDisplaySettingsDP
+
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As CircleOverlayDisplaySettings)
+            If p Is Nothing Then Return
+            DrawCirclesForAllElements = p.DrawCirclesForAllElements
+            ShowSpacingCircle = p.ShowSpacingCircle
+            ShowSelectedHighlight = p.ShowSelectedHighlight
+            HighlightColor = p.HighlightColor
+            DefaultCircleStyle = UUBase.Serialization.LineStyle2DP.GetDataPackage(p.DefaultCircleStyle)
+            Circles = New List(Of CircleSettingsDP)
+            For Each c In p.Circles
+                Circles.Add(CircleSettingsDP.GetDataPackage(c))
+            Next
+        End Sub
 
         Public Property DrawCirclesForAllElements As Boolean
 
@@ -131,6 +172,18 @@ Namespace Serialization
 
     Partial Public Class CircleSettingsDP
 
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As CircleSettings)
+            If p Is Nothing Then Return
+            Enabled = p.Enabled
+            Radius = p.Radius
+            LineStyle = UUBase.Serialization.LineStyle2DP.GetDataPackage(p.LineStyle)
+        End Sub
+
         Public Property Enabled As Boolean
 
         Public Property Radius As Double
@@ -166,6 +219,28 @@ Namespace Serialization
 
 
     Partial Public Class RingOutlineOverlayDisplaySettingsDP
+
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As RingOutlineOverlayDisplaySettings)
+            If p Is Nothing Then Return
+            CollarOffset = p.CollarOffset
+            ToeOffset = p.ToeOffset
+            LeftOffset = p.LeftOffset
+            RightOffset = p.RightOffset
+            MeasuredFrom = p.MeasureFrom
+            LeftRightOffsetMode = p.LeftRightOffsetMode
+            Enabled = p.Enabled
+            IncludeSlot = p.IncludeSlot
+            OutlineStyle = UUBase.Serialization.LineStyle2DP.GetDataPackage(p.OutlineStyle)
+            MeshTypeToTrace = p.MeshTypeToTrace
+            ExtendToMesh = p.ExtendToMesh
+            IntersectionLocation = p.IntersectionLocation
+            LimitToStopeLimit = p.LimitToStopeLimit
+        End Sub
 
         Public Property CollarOffset As Double
         Public Property ToeOffset As Double

@@ -1,5 +1,29 @@
 Namespace Serialization
 Partial Public Class PrimingPointGridSettings_DP
+
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As PrimingPointsGridSettings)
+            If p Is Nothing Then Return
+            Units = p.Units
+            DisplayMode = p.DisplayMode
+            PromptToKeepManualEdits = p.PromptToKeepManualEdits
+            PositionColumnSettings = DecimalUnitColumnDisplaySettingsDP.GetDataPackage(p.PrimingPointPositionColumnSettings)
+            DelayColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.DelayColumnSettings)
+            DelayNumberColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.DelayNumberColumnSettings)
+            ChargeIDColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.ChargeIDColumnSettings)
+            OrderIDColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.OrderIDColumnSettings)
+            DetonatorColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.DetonatorColumnSettings)
+            PrimerColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.PrimerColumnSettings)
+            SlotColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.SlotColumnSettings)
+            BlastColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.BlastColumnSettings)
+            HoleIDColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.HoleIDColumnSettings)
+            PrimerIDColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.PrimerIDColumnSettings)
+            DetonatorIDColumnSettings = BasicColumnDisplaySettingsDP.GetDataPackage(p.DetonatorIDColumnSettings)
+        End Sub
     'Display Column Settings
     Public Property PositionColumnSettings As DecimalUnitColumnDisplaySettingsDP
     ''' <summary>

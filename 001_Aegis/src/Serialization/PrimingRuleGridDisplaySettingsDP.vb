@@ -66,7 +66,7 @@ Public Class PrimingRuleGridDisplaySettingsDP
         If [Enum].IsDefined(GetType(CalteNor.AwesomeGridEnumerations.GridUnits), dp.Units) Then
             settings.Units = CType(dp.Units, CalteNor.AwesomeGridEnumerations.GridUnits)
         Else
-            settings.Units = CalteNor.AwesomeGridEnumerations.GridUnits.Meters
+            settings.Units = CalteNor.AwesomeGridEnumerations.GridUnits.Metric
         End If
 
         Return settings

@@ -64,6 +64,22 @@ Namespace Serialization
     End Class
 
     Partial Public Class RingViewDisplaySettingsDP
+
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As RingViewDisplaySettings)
+            If p Is Nothing Then Return
+            RingOutlineOverlayDisplaySettings = RingOutlineOverlayDisplaySettingsDP.GetDataPackage(p.RingOutlineOverlayDisplaySettings)
+            ToeCircleOverlayDisplaySettings = CircleOverlayDisplaySettingsDP.GetDataPackage(p.ToeCircleOverlayDisplaySettings)
+            CollarCircleOverlayDisplaySettings = CircleOverlayDisplaySettingsDP.GetDataPackage(p.CollarCircleOverlayDisplaySettings)
+            GridLineDisplaySettings = GridDisplaySettingsDP.GetDataPackage(p.GridDisplaySettings)
+            GridOverlayToDisplay = p.GridOverlayToDisplay
+            PrimingPointDisplaySettings = RingViewPrimingPointDisplaySettingsDP.GetDataPackage(p.PrimingPointDisplaySettings)
+            RingGlyphDisplaySettings = RingGlyphDisplaySettingsDP.GetDataPackage(p.RingGlyphDisplaySettings)
+        End Sub
         Property PrimingPointDisplaySettings As RingViewPrimingPointDisplaySettingsDP
         Property GridLineDisplaySettings As GridDisplaySettingsDP
         Property RingOutlineOverlayDisplaySettings As RingOutlineOverlayDisplaySettingsDP

@@ -1,5 +1,17 @@
 Namespace Serialization
 Partial Public Class RemoteDrillingBoundaryDP
+
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As RemoteDrillingBoundary)
+            If p Is Nothing Then Return
+            Enabled = p.Enabled
+            MeshClass = p.MeshClass
+            DrillingDistance = p.DrillingDistance
+        End Sub
  ''' <summary>
  ''' These three values round-trip unchanged.
  ''' </summary>

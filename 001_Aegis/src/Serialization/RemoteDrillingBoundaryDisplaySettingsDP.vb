@@ -3,6 +3,18 @@ Imports calmeZo.Aegis.SecurityStrings
 
 Namespace Serialization
     Partial Public Class RemoteDrillingBoundaryDisplaySettingsDP
+
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As RemoteDrillingBoundaryDisplaySettings)
+            If p Is Nothing Then Return
+            UseMeshColor = p.UseMeshColor
+            OutlineStyle = UUBase.Serialization.LineStyle2DP.GetDataPackage(p.OutlineStyle)
+            MeshClass = p.MeshClass
+        End Sub
         ''' <summary>
         ''' Visible, UseMeshColor and MeshClass are copied directly. The outline style is kept as
         ''' its own nested LineStyle2DP package.

@@ -2,6 +2,19 @@ Imports UUBase.Common.DataStructures
 
 Namespace Serialization
 Partial Public Class RemoteDrillingSettingsDP
+
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As RemoteDrillingSettings)
+            If p Is Nothing Then Return
+            RemoteDrillingBoundaries = New List(Of RemoteDrillingBoundaryDP)
+            For Each b In p.RemoteDrillingBoundaries
+                RemoteDrillingBoundaries.Add(RemoteDrillingBoundaryDP.GetDataPackage(b))
+            Next
+        End Sub
  Public Property RemoteDrillingBoundaries As List(Of RemoteDrillingBoundaryDP)
 
  ' DataPackage Synchronization Functions

@@ -5,6 +5,22 @@ Namespace Serialization
 
 
     Partial Public Class AdjacentRingsDisplaySettingsDP
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As AdjacentRingsReportItemDisplaySettings)
+            If p Is Nothing Then Return
+            ShowAdjacentRings = p.ShowAdjacentRings
+            ShowAdjacentRingId = p.ShowAdjacentRingId
+            PositionAdjacentRingId = p.PositionAdjacentRingId
+            AdjacentRingTolerance = p.AdjacentRingTolerance
+            AdjacentRingsHoleStyle = LineStyle2DP.GetDataPackage(p.AdjacentRingsHoleStyle)
+            ShowAdjacentReferenceLine = p.ShowAdjacentReferenceLine
+            AdjacentRingReferenceLineStyle = LineStyle2DP.GetDataPackage(p.AdjacentRingReferenceLineStyle)
+            UsePathReportLineStyle = p.UsePathReportLineStyle
+            ShowAdjacentRingHoles = p.ShowAdjacentRingHoles
+            ShowAdjacentRingHoleLabels = p.ShowAdjacentRingHoleLabels
+            AdjacentRingHoleLabelStyle = TextStyleDP.GetDataPackage(p.AdjacentRingHoleLabelStyle)
+        End Sub
         Public Property ShowAdjacentRings As Boolean
         Public Property ShowAdjacentRingId As Boolean
         Public Property PositionAdjacentRingId As Integer

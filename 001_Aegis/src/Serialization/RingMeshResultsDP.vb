@@ -2,6 +2,40 @@ Namespace Serialization
 Partial Public Class RingMeshResultsDP
     Inherits Object
 
+    ''' <summary>An empty package, for the serializer.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>
+    ''' A package holding one ring's results, its ring named by the indexes of its ring set and
+    ''' ring entity in the scenario (-1 and -1 when the ring is not found there).
+    ''' </summary>
+    Public Sub New(b As RingMeshResults, scenario As Scenario)
+        AssociatedRingSetIndex = -1
+        AssociatedRingEntityIndex = -1
+        MeshResults = New List(Of MeshResultsDP)
+        If b Is Nothing Then Return
+        Color = b.Color
+        Visible = b.Visible
+        If b.MeshResultsList IsNot Nothing Then
+            For Each m In b.MeshResultsList
+                MeshResults.Add(MeshResultsDP.GetDataPackage(m))
+            Next
+        End If
+        If scenario Is Nothing OrElse scenario.RingSets Is Nothing OrElse b.AssociatedItem Is Nothing Then Return
+        For setIndex As Integer = 0 To scenario.RingSets.Count - 1
+            Dim entities = scenario.RingSets(setIndex).RingEntities
+            If entities Is Nothing Then Continue For
+            For entityIndex As Integer = 0 To entities.Count - 1
+                If entities(entityIndex).Ring Is b.AssociatedItem Then
+                    AssociatedRingSetIndex = setIndex
+                    AssociatedRingEntityIndex = entityIndex
+                    Return
+                End If
+            Next
+        Next
+    End Sub
+
 #Region " Properties "
 
     Public Property AssociatedRingSetIndex As Integer

@@ -82,8 +82,8 @@ Public Class RingViewItemDisplaySettingsDP
             settings.WireframeRenderSettings = WireframeRenderSettingsDP.LoadFromDataPackage(dataPackage.WireframeRenderSettings)
         End If
 
-        If (dataPackage.PolylineRenderSettings IsNot Nothing) Then settings.PolylineRenderSettings = Settings.New_Project_Settings.Misc._Settings_Objects.Polyline_Settings.PolylineRenderSettingsDP.LoadFromDataPackage(dataPackage.PolylineRenderSettings)
-        If (dataPackage.AnnotatedPointDisplaySettings IsNot Nothing) Then settings.AnnotatedPointDisplaySettings = Settings.New_Project_Settings.Misc._Settings_Objects.PointRenderSettings.AnnotatedPointDisplaySettingsDp.LoadFromDataPackage(dataPackage.AnnotatedPointDisplaySettings)
+        If (dataPackage.PolylineRenderSettings IsNot Nothing) Then settings.PolylineRenderSettings = Global.Aegis.Settings.New_Project_Settings.Misc._Settings_Objects.Polyline_Settings.PolylineRenderSettingsDP.LoadFromDataPackage(dataPackage.PolylineRenderSettings)
+        If (dataPackage.AnnotatedPointDisplaySettings IsNot Nothing) Then settings.AnnotatedPointDisplaySettings = Global.Aegis.Settings.New_Project_Settings.Misc._Settings_Objects.PointRenderSettings.AnnotatedPointDisplaySettingsDp.LoadFromDataPackage(dataPackage.AnnotatedPointDisplaySettings)
         Return settings
     End Function
 

@@ -3,6 +3,17 @@ Imports UUBase.Serialization
 Namespace Serialization
 Partial Public Class SVGIconMappingDP
 
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As SVGIconMapping)
+            If p Is Nothing Then Return
+            ItemID = p.ItemID
+            Icon = SVGStampDP.GetDataPackage(p.Icon)
+        End Sub
+
  Public Property ItemID As String
  Public Property Icon As SVGStampDP
 

@@ -1,5 +1,25 @@
 Namespace Serialization
 Partial Public Class StopeLayoutGrid_Settings_DP
+
+        ''' <summary>An empty package, for the serializer.</summary>
+        Public Sub New()
+        End Sub
+
+        ''' <summary>A package holding the values of the given settings; Nothing gives an empty package.</summary>
+        Public Sub New(p As StopeLayoutGrid_Settings)
+            If p Is Nothing Then Return
+            NumDigits = p.NumDecimalDigits
+            ShowTrailingZeros = p.ShowTrailingZeros
+            Units = p.Units
+            ColumnBurdenNextUnit = p.ColumnBurdenNextUnit
+            ColumnBurdenPrevUnit = p.ColumnBurdenPreviousUnit
+            ColumnDistanceStartReferenceLineUnit = p.ColumnDistanceStartReferenceLineUnit
+            ColumnDistanceEndReferenceLineUnit = p.ColumnDistanceEndReferenceLineUnit
+            ShowBurdenNextColumn = p.ShowBurdenNextColumn
+            ShowBurdenPreviousColumn = p.ShowBurdenPreviousColumn
+            ShowDistanceEndReferenceLineColumn = p.ShowDistanceEndReferenceLineColumn
+            ShowDistanceStartReferenceLineColumn = p.ShowDistanceStartReferenceLineColumn
+        End Sub
     ''' <summary>
     ''' Units are stored as Integer values and are cast back to GridUnits on load.
     ''' </summary>

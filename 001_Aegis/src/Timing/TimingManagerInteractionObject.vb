@@ -23,6 +23,12 @@ Namespace Timing
 
         Private m_ActiveRingSet As RingSet
 
+        ''' <summary>The timing of the scenario's blasts, starting on its active ring set.</summary>
+        Public Sub New(scenario As Scenario)
+            m_Scenario = scenario
+            ActiveRingSet = scenario?.ActiveRingSet
+        End Sub
+
         ReadOnly Property ActiveProject As Project
             Get
                 ' Nothing when there is no scenario.

@@ -119,6 +119,17 @@ Namespace UI
             Me.New(stope, ring, False)
         End Sub
 
+        ''' <summary>The preview of the ring's drill-plan file (an .xml file named after the ring, and its stope when asked).</summary>
+        Public Sub New(stope As Stope, ring As Ring, includeStopeInName As Boolean)
+            _stope = stope
+            _ring = ring
+            Me.IncludeStopeInName = includeStopeInName
+            _extension = ".xml"
+            _prefix = String.Empty
+            _suffix = String.Empty
+            UpdateName()
+        End Sub
+
 #End Region
 
 #Region "Implements INotifyPropertyChanged"
@@ -164,6 +175,15 @@ Namespace UI
             hashCode = hashCode Xor Ring.GetHashCode()
             Return hashCode
         End Function
+
+        ''' <summary>Makes the name again from the prefix, the stope (when asked), the ring, the suffix and the extension.</summary>
+        Public Sub UpdateName()
+            If IncludeStopeInName Then
+                Name = String.Format("{0}{1}{2}{3}{4}", _prefix, StopeName, _ring.Name, _suffix, _extension)
+            Else
+                Name = String.Format("{0}{1}{2}{3}", _prefix, _ring.Name, _suffix, _extension)
+            End If
+        End Sub
 
         Public Sub ResetName()
             ' Replaces the name with the bare ring name, without prefix, stope, suffix or

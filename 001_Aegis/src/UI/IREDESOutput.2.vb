@@ -22,10 +22,10 @@ Partial Public Class IREDESOutput
         End Get
         Set(value As Boolean)
             ' The previews are touched only when the value changes. Once it does change,
-            ' mFileNamePreviews must already be assigned, because For Each over Nothing throws.
+            ' SelectedRings must already be assigned, because For Each over Nothing throws.
             If _PrefixWithStopeName <> value Then
                 _PrefixWithStopeName = value
-                For Each FNP As FileNamePreview In mFileNamePreviews
+                For Each FNP As FileNamePreview In SelectedRings
                     FNP.IncludeStopeInName = _PrefixWithStopeName
                 Next
             End If
@@ -192,7 +192,7 @@ Partial Public Class IREDESOutput
     ''' <summary>
     ''' Each entry's IncludeStopeInName is kept in step with PrefixWithStopeName.
     ''' </summary>
-    Private mFileNamePreviews As ComponentModel.BindingList(Of FileNamePreview)
+    Private SelectedRings As ComponentModel.BindingList(Of FileNamePreview)
 
 #End Region
 

@@ -180,11 +180,12 @@ Partial Public Class IREDESOutput
         ' The imperial renaming has to happen before SetRingFileNames below, or the preview would
         ' show the old names.
         If Not rollbackOnOk AndAlso ConvertToImperialCheckBox.Checked Then
-            _ringFileNames = SetFilenames(_ringFileNames)
+            SelectedRings = SetFilenames(SelectedRings)
         End If
 
         'Fix up the file names based on the options selected so the preview window is correct.
-        Me.SetRingFileNames(_ringFileNames, Me.SeparateSlotsCheckBox.Checked)
+        Me.SetRingFileNames(SelectedRings, Me.SeparateSlotsCheckBox.Checked)
+        OutputRings(SelectedRings, Me.SeparateSlotsCheckBox.Checked)
 
         Close()
     End Sub
@@ -214,7 +215,7 @@ Partial Public Class IREDESOutput
 
     Private Sub PrefixTextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrefixTextBox.TextChanged
         ' Every keystroke updates all previews, so they always match the box.
-        For Each rn As FileNamePreview In Me._ringFileNames
+        For Each rn As FileNamePreview In Me.SelectedRings
             rn.Prefix = Me.PrefixTextBox.Text
         Next rn
     End Sub
@@ -229,7 +230,7 @@ Partial Public Class IREDESOutput
 
 
     Private Sub SuffixTextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SuffixTextBox.TextChanged
-        For Each rn As FileNamePreview In Me._ringFileNames
+        For Each rn As FileNamePreview In Me.SelectedRings
             rn.Suffix = Me.SuffixTextBox.Text
         Next rn
     End Sub
@@ -280,49 +281,49 @@ Partial Public Class IREDESOutput
     ''' transformation that will be used.
     ''' </summary>
     Private Sub XYLRadioButton_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles XYLRadioButton.CheckedChanged
-        Me.CSPictureBox.Image = My.Resources.Drawings.XYL
+        Me.CSPictureBox.Image = My.Resources.Resources.XYL
         Me._displayTransformation = IREDES.Core.Ring.Transformation.XYL
         Me.ToggleCoordinateDisplay()
     End Sub
 
     Private Sub XZLRadioButton_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles XZLRadioButton.CheckedChanged
-        Me.CSPictureBox.Image = My.Resources.Drawings.XZL
+        Me.CSPictureBox.Image = My.Resources.Resources.XZL
         Me._displayTransformation = IREDES.Core.Ring.Transformation.XZL
         Me.ToggleCoordinateDisplay()
     End Sub
 
     Private Sub YXLRadioButton_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles YXLRadioButton.CheckedChanged
-        Me.CSPictureBox.Image = My.Resources.Drawings.YXL
+        Me.CSPictureBox.Image = My.Resources.Resources.YXL
         Me._displayTransformation = IREDES.Core.Ring.Transformation.YXL
         Me.ToggleCoordinateDisplay()
     End Sub
 
     Private Sub YZLRadioButton_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles YZLRadioButton.CheckedChanged
-        Me.CSPictureBox.Image = My.Resources.Drawings.YZL
+        Me.CSPictureBox.Image = My.Resources.Resources.YZL
         Me._displayTransformation = IREDES.Core.Ring.Transformation.YZL
         Me.ToggleCoordinateDisplay()
     End Sub
 
     Private Sub ZXLRadioButton_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles ZXLRadioButton.CheckedChanged
-        Me.CSPictureBox.Image = My.Resources.Drawings.ZXL
+        Me.CSPictureBox.Image = My.Resources.Resources.ZXL
         Me._displayTransformation = IREDES.Core.Ring.Transformation.ZXL
         Me.ToggleCoordinateDisplay()
     End Sub
 
-    Private Sub ZXRRadioButton_CheckedChanged(sender As System.Object, e As System.EventArgs)
-        Me.CSPictureBox.Image = My.Resources.Drawings.ZYL
+    Private Sub ZYLRadioButton_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles ZYLRadioButton.CheckedChanged
+        Me.CSPictureBox.Image = My.Resources.Resources.ZYL
         Me._displayTransformation = IREDES.Core.Ring.Transformation.ZYL
         Me.ToggleCoordinateDisplay()
     End Sub
 
-    Private Sub ZmZRadioButton_CheckedChanged(sender As System.Object, e As System.EventArgs)
-        Me.CSPictureBox.Image = My.Resources.Drawings.ZminusX
-        Me._displayTransformation = IREDES.Core.Ring.Transformation.ZmsZL
+    Private Sub ZmZRadioButton_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles ZminusXLRadioButton.CheckedChanged
+        Me.CSPictureBox.Image = My.Resources.Resources.ZminusX
+        Me._displayTransformation = IREDES.Core.Ring.Transformation.ZminusX
         Me.ToggleCoordinateDisplay()
     End Sub
 
     Private Sub XYRRadioButton_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles XYRRadioButton.CheckedChanged
-        Me.CSPictureBox.Image = My.Resources.Drawings.XYR
+        Me.CSPictureBox.Image = My.Resources.Resources.XYR
         Me._displayTransformation = IREDES.Core.Ring.Transformation.XYR
         Me.ToggleCoordinateDisplay()
     End Sub

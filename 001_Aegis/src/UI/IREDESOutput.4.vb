@@ -12,31 +12,31 @@ Partial Public Class IREDESOutput
 #Region " RadioButton Events "
 
     Private Sub YXRRadioButton_CheckedChanged(sender As Object, e As EventArgs) Handles YXRRadioButton.CheckedChanged
-        CSPictureBox.Image = My.Resources.UI_Images.YXR
+        CSPictureBox.Image = My.Resources.Resources.YXR
         Me.RingCoordinateConvention = IREDES.Core.Ring.Transformation.YXR
         RingPreview()
     End Sub
 
-    Private Sub ZXRRadioButton_CheckedChanged(sender As Object, e As EventArgs)
-        CSPictureBox.Image = My.Resources.UI_Images.ZXR
+    Private Sub ZXRRadioButton_CheckedChanged(sender As Object, e As EventArgs) Handles ZXRRadioButton.CheckedChanged
+        CSPictureBox.Image = My.Resources.Resources.ZXR
         Me.RingCoordinateConvention = IREDES.Core.Ring.Transformation.ZXR
         RingPreview()
     End Sub
 
-    Private Sub XZRRadioButton_CheckedChanged(sender As Object, e As EventArgs)
-        CSPictureBox.Image = My.Resources.UI_Images.XZR
+    Private Sub XZRRadioButton_CheckedChanged(sender As Object, e As EventArgs) Handles XZRRadioButton.CheckedChanged
+        CSPictureBox.Image = My.Resources.Resources.XZR
         Me.RingCoordinateConvention = IREDES.Core.Ring.Transformation.XZR
         RingPreview()
     End Sub
 
     Private Sub YZRRadioButton_CheckedChanged(sender As Object, e As EventArgs) Handles YZRRadioButton.CheckedChanged
-        CSPictureBox.Image = My.Resources.UI_Images.YZR
+        CSPictureBox.Image = My.Resources.Resources.YZR
         Me.RingCoordinateConvention = IREDES.Core.Ring.Transformation.YZR
         RingPreview()
     End Sub
 
     Private Sub ZYRRadioButton_CheckedChanged(sender As Object, e As EventArgs) Handles ZYRRadioButton.CheckedChanged
-        CSPictureBox.Image = My.Resources.UI_Images.ZYR
+        CSPictureBox.Image = My.Resources.Resources.ZYR
         Me.RingCoordinateConvention = IREDES.Core.Ring.Transformation.ZYR
         RingPreview()
     End Sub
@@ -46,7 +46,7 @@ Partial Public Class IREDESOutput
 #Region " CheckBox events "
 
     Private Sub IncludeNAVHolesCheckbox_CheckedChanged(sender As Object, e As EventArgs) Handles IncludeNAVHolesCheckbox.CheckedChanged
-        Me.IncludeNAV = IncludeNAVHolesCheckbox.Checked
+        Me.IncludeNAVHoles = IncludeNAVHolesCheckbox.Checked
     End Sub
 
 #End Region
@@ -54,7 +54,7 @@ Partial Public Class IREDESOutput
 #Region " ComboBox events "
 
     Private Sub NAVHolesOriginDropdown_SelectedIndexChanged(sender As Object, e As EventArgs) Handles NAVHolesOriginDropdown.SelectedIndexChanged
-        Me.NAVHoleOriginIndex = NAVHolesOriginDropdown.SelectedIndex
+        Me.NAVHoleOrigin = NAVHolesOriginDropdown.SelectedIndex
     End Sub
 
 #End Region
@@ -73,28 +73,28 @@ Partial Public Class IREDESOutput
     ''' Stores the Backsight Label
     ''' </summary>
     Private Sub BackSightLabelTextbox_TextChanged(sender As Object, e As EventArgs) Handles BackSightLabelTextbox.TextChanged
-        Me.BackSightLabel = BackSightLabelTextbox.Text
+        Me.BackNAVPointLabel = BackSightLabelTextbox.Text
     End Sub
 
     ''' <summary>
     ''' Stores the FrontSite Label
     ''' </summary>
-    Private Sub FrontSiteLabelTextbox_TextChanged(sender As Object, e As EventArgs)
-        Me.FrontSiteLabel = FrontSiteLabelTextbox.Text
+    Private Sub FrontSiteLabelTextbox_TextChanged(sender As Object, e As EventArgs) Handles FrontSiteLabelTextbox.TextChanged
+        Me.FrontNAVPointLabel = FrontSiteLabelTextbox.Text
     End Sub
 
     ''' <summary>
     ''' Stores the NAV Label
     ''' </summary>
     Private Sub NAVRefLabelTextbox_TextChanged(sender As Object, e As EventArgs) Handles NAVRefLabelTextbox.TextChanged
-        Me.NAVRefLabel = NAVRefLabelTextbox.Text
+        Me.LeftNAVPointLabel = NAVRefLabelTextbox.Text
     End Sub
 
     ''' <summary>
     ''' Stores the NAV Grade Label
     ''' </summary>
-    Private Sub NAVGradeLabelTextbox_TextChanged(sender As Object, e As EventArgs)
-        Me.NAVGradeLabel = NAVGradeLabelTextbox.Text
+    Private Sub NAVGradeLabelTextbox_TextChanged(sender As Object, e As EventArgs) Handles NAVGradeLabelTextbox.TextChanged
+        Me.RightNAVPointLabel = NAVGradeLabelTextbox.Text
     End Sub
 
 #End Region
@@ -226,8 +226,8 @@ Partial Public Class IREDESOutput
         SelectedRings = New BindingList(Of FileNamePreview)
 
         gc = OutputPreviewGridControl
-        gc.AddBindingColumn(My.Resources.UI_Strings.str_Stope, My.Resources.UI_Strings.str_col_Stope, False, False, StringAlignment.Center, StringAlignment.Near)
-        gc.AddBindingColumn(My.Resources.UI_Strings.str_File_Name, My.Resources.UI_Strings.str_FileName, True, True, StringAlignment.Center, StringAlignment.Near)
+        gc.AddBindingColumn(My.Resources.UI_Strings.str_Stope, FileNamePreview.PI_STOPENAME, False, False, StringAlignment.Center, StringAlignment.Near)
+        gc.AddBindingColumn(My.Resources.UI_Strings.str_File_Name, FileNamePreview.PI_NAME, True, True, StringAlignment.Center, StringAlignment.Near)
 
         gc = DrillDataGridControl
 
@@ -243,7 +243,7 @@ Partial Public Class IREDESOutput
         ' One row is added per stope. It is bound to the stope so the drill data can be written
         ' back to it.
         For Each s In allStopes
-            gc.Rows.Add(New AddDrillDataGridRowx(s))
+            gc.Rows.Add(New RingGridRow(s))
         Next
 
         gc = Nothing
@@ -253,7 +253,7 @@ Partial Public Class IREDESOutput
     Private Sub SaveDrillDatum()
 
         For Each x In DrillDataGridControl.Rows
-            Dim row As AddDrillDataGridRowx = TryCast(x, AddDrillDataGridRowx)
+            Dim row As RingGridRow = TryCast(x, RingGridRow)
             If row IsNot Nothing Then
                 ' Each stope gets a new Drill object. SelectedDrill and existing previews still
                 ' refer to the replaced instance.
@@ -263,13 +263,13 @@ Partial Public Class IREDESOutput
     End Sub
 
     Private Sub onDrillDataGrid_SelectionChanged(sender As Object, e As EventArgs) Handles DrillDataGridControl.SelectionChanged
-        Dim i As AddDrillDataGridRowx
+        Dim i As RingGridRow
         If DrillDataGridControl.SelectedElements.Count > 0 Then
             ' Only the first selected row is used. Other selected elements are ignored.
-            i = TryCast(DrillDataGridControl.SelectedElements(0), AddDrillDataGridRowx)
+            i = TryCast(DrillDataGridControl.SelectedElements(0), RingGridRow)
             If i IsNot Nothing Then
                 SelectedDrill = i.Stope.Drill
-                RingTypeSelection(SelectedDrill.RingCoordinateConvention)
+                SelectTransformation2(SelectedDrill.RingCoordinateConvention)
             End If
 
         End If
@@ -287,7 +287,7 @@ Partial Public Class IREDESOutput
     ''' Gets if the Label is placed at the HoleLine or Row.Start.
     ''' </summary>
     Private Function HoleLabelsAtStop() As Boolean
-        If CInt(Me.cmbHoleLineStart.SelectedEnumValue) = 1 Then
+        If Convert.ToInt32(Me.cmbHoleLineStart.SelectedEnumValue) = 1 Then
             Return True
         Else
             Return False

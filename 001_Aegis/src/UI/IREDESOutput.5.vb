@@ -16,15 +16,21 @@ Partial Public Class IREDESOutput
     Private Class RingGridRow
         Inherits GridRow
         Public Property Stope As Stope
+
+        ''' <summary>A row of the drill grid: the stope, its drill's manufacturer and model.</summary>
+        Public Sub New(stope As Stope)
+            MyBase.New(stope.Name, stope.Drill?.Manufacturer, stope.Drill?.Name)
+            Me.Stope = stope
+        End Sub
     End Class
 
     ''' <summary>
-    ''' Sets the transformation on every ring in AegisRings and does nothing when that list is
+    ''' Sets the transformation on every ring in SelectedRings and does nothing when that list is
     ''' Nothing.
     ''' </summary>
     Private Sub ApplyTransformationToRings(newTransformation As Ring.Transformation)
-        If AegisRings IsNot Nothing Then
-            For Each preview In AegisRings
+        If SelectedRings IsNot Nothing Then
+            For Each preview In SelectedRings
                 preview.Ring.TransformationType = newTransformation
             Next
         End If
@@ -51,10 +57,10 @@ Partial Public Class IREDESOutput
     ''' <summary>
     ''' Removes surveyed holes from the ring's own hole list, so the removal lasts after export.
     ''' Returns True only when that leaves no holes, and then records the ring name. When
-    ''' IncludeSurveyedHoles is set it never skips a ring, even one with no holes.
+    ''' IncludeSurveyed is set it never skips a ring, even one with no holes.
     ''' </summary>
     Private Function TryCleanUpSurveyFlags(ByRef holes As List(Of Hole), ringName As String, ByRef ringsNotCreated As List(Of String)) As Boolean
-        If Not IncludeSurveyedHoles Then
+        If Not IncludeSurveyed Then
             holes.RemoveAll(Function(h) h.Surveyed)
             If holes.Count = 0 Then
                 ringsNotCreated.Add(ringName)
@@ -95,7 +101,7 @@ Partial Public Class IREDESOutput
 
         ' The transformation-origin flag is set again from the form option on every export, before
         ' handedness is read from the ring.
-        For Each IREDESRingPreview In AegisRings
+        For Each IREDESRingPreview In SelectedRings
             ' Determine if we need to use the Reference Line Intersection point as the rings Transformation Origin
             If (Me.UseReferenceLineIntersectionAsTransformationOrigin) Then
                 IREDESRingPreview.Ring.UseReferenceLineIntersectionAsTransformationOrigin = True
@@ -114,7 +120,7 @@ Partial Public Class IREDESOutput
                 ' and the NAV holes have to be added before GetDRPLan so they appear in the main
                 ' plan.
                 UpdateNAVHolesBasedOnOption(IREDESRingPreview.Ring)
-                Dim allMeshes As IEnumerable(Of AegisMesh) = AegisProjectManager.ActiveProject.GetAllMeshesOfType(AegisMesh.MeshType.Void)
+                Dim allMeshes As IEnumerable(Of AegisMesh) = _global.ActiveProject.GetAllMeshesOfType(AegisMesh.MeshType.Void)
                 Dim tmpList As List(Of Point3) = GetNAVPoints(IREDESRingPreview.Ring, allMeshes)
                 ' GetNAVPoints returns Nothing when there are no void meshes, and the NAV points
                 ' then stay as they were. Otherwise each of the four points is either a void hit
@@ -129,14 +135,14 @@ Partial Public Class IREDESOutput
                 AddNAVPoints(IREDESRingPreview.Ring)
                 ' The seventh argument is False here, while OutputRingsVersion3 passes True. The
                 ' other arguments are the same.
-                xdoc = IREDES.Core.DRPlanFactory.GetDRPLan(IREDES.Core.DRPlanFactory.DRPPLanVersion.One, IREDESRingPreview.Ring, TransformCoordinatesCheckBox.Checked, ringDrill, UseIsoCenter(), bIsRightHanded, False, ShowDirectionOverride, chkIncludeTunnelProfile.Checked, chkIncludeSiteOptionData.Checked, IncludeRegenRecipes)
+                xdoc = IREDES.Core.DRPlanFactory.GetDRPLan(IREDES.Core.DRPlanFactory.DRPPLanVersion.One, IREDESRingPreview.Ring, TransformCoordinatesCheckBox.Checked, ringDrill, UseIsoCenter(), bIsRightHanded, False, HoleLabelsAtStop(), chkIncludeTunnelProfile.Checked, chkIncludeSiteOptionData.Checked, GetOptionDataFromDialog())
                 ' A slot file is produced only when the ring has slot holes. It uses the same
                 ' transform, drill and option settings as the main plan, except that the direction
                 ' override is always False.
                 If IREDESRingPreview.Ring.SlotHoles.Count > 0 Then
                     Dim slotRing As New Ring(IREDESRingPreview.Ring)
                     slotRing.Holes.AddRange(IREDESRingPreview.Ring.SlotHoles)
-                    xdoc_Slots = IREDES.Core.DRPlanFactory.GetDRPLan(IREDES.Core.DRPlanFactory.DRPPLanVersion.One, slotRing, TransformCoordinatesCheckBox.Checked, ringDrill, UseIsoCenter(), bIsRightHanded, False, False, chkIncludeTunnelProfile.Checked, chkIncludeSiteOptionData.Checked, IncludeRegenRecipes)
+                    xdoc_Slots = IREDES.Core.DRPlanFactory.GetDRPLan(IREDES.Core.DRPlanFactory.DRPPLanVersion.One, slotRing, TransformCoordinatesCheckBox.Checked, ringDrill, UseIsoCenter(), bIsRightHanded, False, False, chkIncludeTunnelProfile.Checked, chkIncludeSiteOptionData.Checked, GetOptionDataFromDialog())
                 End If
                 'Writefile
                 Dim fileName As String = Path.Combine(outputFolder, IREDESRingPreview.Name)
@@ -173,7 +179,7 @@ Partial Public Class IREDESOutput
             Dim fileEncoding As New UTF8Encoding(False)
             Dim ringsNotCreated As New List(Of String)
 
-            For Each previewRing In AegisRings
+            For Each previewRing In SelectedRings
                 ' Determine if we need to use the Reference Line Intersection point as the rings Transformation Origin
                 If (Me.UseReferenceLineIntersectionAsTransformationOrigin) Then
                     previewRing.Ring.UseReferenceLineIntersectionAsTransformationOrigin = True
@@ -188,7 +194,7 @@ Partial Public Class IREDESOutput
                 Dim ringDrill As IREDES.Core.Drill = previewRing.Stope.Drill
                 If (Not TryCleanUpSurveyFlags(previewRing.Ring.Holes, previewRing.Ring.Name, ringsNotCreated)) Then
                     UpdateNAVHolesBasedOnOption(previewRing.Ring)
-                    Dim allMeshes As IEnumerable(Of AegisMesh) = AegisProjectManager.ActiveProject.GetAllMeshesOfType(AegisMesh.MeshType.Void)
+                    Dim allMeshes As IEnumerable(Of AegisMesh) = _global.ActiveProject.GetAllMeshesOfType(AegisMesh.MeshType.Void)
                     Dim tmpList As List(Of Point3) = GetNAVPoints(previewRing.Ring, allMeshes)
                     If tmpList IsNot Nothing AndAlso tmpList.Count = 4 Then
                         previewRing.Ring.FrontNAVPoint = tmpList(0)
@@ -198,7 +204,7 @@ Partial Public Class IREDESOutput
                     End If
                     WriteNavLines(previewRing.Ring, previewRing.Name, outputFolder)
                     AddNAVPoints(previewRing.Ring)
-                    xdoc = IREDES.Core.DRPlanFactory.GetDRPLan(IREDES.Core.DRPlanFactory.DRPPLanVersion.One, previewRing.Ring, TransformCoordinatesCheckBox.Checked, ringDrill, UseIsoCenter(), bIsRightHanded, True, ShowDirectionOverride, chkIncludeTunnelProfile.Checked, chkIncludeSiteOptionData.Checked, IncludeRegenRecipes)
+                    xdoc = IREDES.Core.DRPlanFactory.GetDRPLan(IREDES.Core.DRPlanFactory.DRPPLanVersion.One, previewRing.Ring, TransformCoordinatesCheckBox.Checked, ringDrill, UseIsoCenter(), bIsRightHanded, True, HoleLabelsAtStop(), chkIncludeTunnelProfile.Checked, chkIncludeSiteOptionData.Checked, GetOptionDataFromDialog())
                     'Writefile
                     Dim fileName As String = Path.Combine(outputFolder, previewRing.Name)
 
@@ -219,7 +225,7 @@ Partial Public Class IREDESOutput
         If navRing Is Nothing OrElse Not IncludeNAVHoles Then Return
 
         Dim navFileName As String = UUBase.Common.files.Paths.GenerateNewFileName(outputFolder, ringFileName, "_NAV.dxf")
-        Dim lineTags As New Dictionary(Of String, String) From {{ARINGColors.RingName, navRing.Name}}
+        Dim lineTags As New Dictionary(Of String, String) From {{ExportLinesBaseClass.POINT_NAME, navRing.Name}}
 
         ' The front-back line is blue and the left-right line is green, and both are tagged with
         ' the ring name.
@@ -232,7 +238,7 @@ Partial Public Class IREDESOutput
         ' If no exporter matches the path, nothing is written and no message is shown.
         If exporter Is Nothing Then Return
 
-        exporter.Export(AegisProjectManager.ActiveProject.Metric)
+        exporter.Export(_global.ActiveProject.Metric)
     End Sub
 
     Private Sub UpdateNAVHolesBasedOnOption(navRing As Ring)
@@ -298,7 +304,7 @@ Partial Public Class IREDESOutput
         If allmeshes Is Nothing OrElse allmeshes.Count = 0 Then Return Nothing
         ' The parameters come back in a sorted set, so the lowest parameter along the line is the
         ' point that gets used.
-        Dim pointList As SortedSet(Of Double) = MeshIntersections.GetMeshIntersections(allmeshes, navLine, plane, False)
+        Dim pointList As SortedSet(Of Double) = Tools.SharedToolFunctions.GetMeshIntersections(allmeshes, navLine, plane, False)
         If pointList IsNot Nothing AndAlso pointList.Count > 0 Then
             Return navLine.getPointAt(pointList(0))
         End If
@@ -322,43 +328,43 @@ Partial Public Class IREDESOutput
 
         Select Case orth
 
-            Case Ring.Transformation.XYRotateXXZ
+            Case Ring.Transformation.XYR
                 XYRRadioButton.Checked = True
 
-            Case Ring.Transformation.XZRotateXXY
+            Case Ring.Transformation.XZR
                 XZRRadioButton.Checked = True
 
-            Case Ring.Transformation.ZXRotateXYY
+            Case Ring.Transformation.ZXR
                 ZXRRadioButton.Checked = True
 
-            Case Ring.Transformation.ZYRotateXYX
+            Case Ring.Transformation.ZYR
                 ZYRRadioButton.Checked = True
 
-            Case Ring.Transformation.YXRotateYZZ
+            Case Ring.Transformation.YXR
                 YXRRadioButton.Checked = True
 
-            Case Ring.Transformation.YZRotateYXX
+            Case Ring.Transformation.YZR
                 YZRRadioButton.Checked = True
 
-            Case Ring.Transformation.XYLeftOriented
+            Case Ring.Transformation.XYL
                 XYLRadioButton.Checked = True
 
-            Case Ring.Transformation.XZLeftOriented
+            Case Ring.Transformation.XZL
                 XZLRadioButton.Checked = True
 
-            Case Ring.Transformation.YXLeftOriented
+            Case Ring.Transformation.YXL
                 YXLRadioButton.Checked = True
 
-            Case Ring.Transformation.YZLeftOriented
+            Case Ring.Transformation.YZL
                 YZLRadioButton.Checked = True
 
-            Case Ring.Transformation.ZXLeftOriented
+            Case Ring.Transformation.ZXL
                 ZXLRadioButton.Checked = True
 
-            Case Ring.Transformation.ZYLeftOriented
+            Case Ring.Transformation.ZYL
                 ZYLRadioButton.Checked = True
 
-            Case Ring.Transformation.ZminusXLeftOriented
+            Case Ring.Transformation.ZminusX
                 ZminusXLRadioButton.Checked = True
 
             Case Else
@@ -369,7 +375,7 @@ Partial Public Class IREDESOutput
     End Sub
 
     ''' <summary>
-    ''' Builds a converted copy of each ring in AegisRings; the argument is only checked for being
+    ''' Builds a converted copy of each ring in SelectedRings; the argument is only checked for being
     ''' empty. Coordinates go through the feet-to-inch converter and diameters through the
     ''' metre-to-millimetre converter. Only the name, normal, origin, alternate origin, holes and
     ''' tunnel outlines are set on the copy.
@@ -379,7 +385,7 @@ Partial Public Class IREDESOutput
         Dim vals As New BindingList(Of FileNamePreview)
         Dim metricConverter As New UUBase.Common.Math.Units.LengthConverter(UUBase.Common.Math.Units.Length.Unit.Metre, UUBase.Common.Math.Units.Length.Unit.Millimeter)
         Dim englishConverter As New UUBase.Common.Math.Units.LengthConverter(UUBase.Common.Math.Units.Length.Unit.Feet, UUBase.Common.Math.Units.Length.Unit.Inch)
-        For Each aegisRing In AegisRings
+        For Each aegisRing In SelectedRings
             Dim baseRing As IREDES.Core.Ring = aegisRing.Ring
             Dim newOrigin As Point3 = ConvertVersion3Points(baseRing.Origin, englishConverter)
             Dim newRing As New Ring(baseRing.Name, baseRing.RingPlane.normal, newOrigin)

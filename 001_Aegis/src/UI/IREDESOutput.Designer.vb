@@ -120,7 +120,7 @@ Namespace UI
             Me.OutputPreviewGridControl.DefaultRowHeight = 0
             Me.OutputPreviewGridControl.DisplayBaseUnits = False
             resources.ApplyResources(Me.OutputPreviewGridControl, "OutputPreviewGridControl")
-            Me.OutputPreviewGridControl.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.All
+            Me.OutputPreviewGridControl.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.Both
             Me.OutputPreviewGridControl.GridTitle = Nothing
             Me.OutputPreviewGridControl.HScrollOffset = 0
             Me.OutputPreviewGridControl.InitialActiveRow = DevComponents.DotNetBar.SuperGrid.RelativeRow.FirstRow
@@ -296,7 +296,7 @@ Namespace UI
             Me.DrillDataGridControl.DataSource = Nothing
             Me.DrillDataGridControl.DefaultRowHeight = 0
             Me.DrillDataGridControl.DisplayBaseUnits = False
-            Me.DrillDataGridControl.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.All
+            Me.DrillDataGridControl.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.Both
             Me.DrillDataGridControl.GridTitle = Nothing
             Me.DrillDataGridControl.HScrollOffset = 0
             Me.DrillDataGridControl.InitialActiveRow = DevComponents.DotNetBar.SuperGrid.RelativeRow.FirstRow

@@ -265,7 +265,7 @@ Public Class IREDESQualityReportOutput
 
     Private Sub XYLRadioButton_XYLRadioButton(sender As Object, e As EventArgs) Handles XYLRadioButton.CheckedChanged
 
-        Ring_CSType = Ring.Transformation.X_Y_L
+        Ring_CSType = Ring.Transformation.XYL
 
         Me.CSPictureBox.Image = My.Resources.XYL
 
@@ -274,7 +274,7 @@ Public Class IREDESQualityReportOutput
 
     Private Sub XZLRadioButton_XZLRadioButton(sender As Object, e As EventArgs) Handles XZLRadioButton.CheckedChanged
 
-        Ring_CSType = Ring.Transformation.X_Z_L
+        Ring_CSType = Ring.Transformation.XZL
 
         Me.CSPictureBox.Image = My.Resources.XZL
 
@@ -284,7 +284,7 @@ Public Class IREDESQualityReportOutput
 
     Private Sub YXLRadioButton_YXLRadioButton(sender As Object, e As EventArgs) Handles YXLRadioButton.CheckedChanged
 
-        Ring_CSType = Ring.Transformation.Y_X_L
+        Ring_CSType = Ring.Transformation.YXL
 
         Me.CSPictureBox.Image = My.Resources.YXL
 
@@ -297,7 +297,7 @@ Public Class IREDESQualityReportOutput
 
     Private Sub YZLRadioButton_CheckedChanged(sender As Object, e As EventArgs) Handles YZLRadioButton.CheckedChanged
 
-        Ring_CSType = Ring.Transformation.Y_Z_L
+        Ring_CSType = Ring.Transformation.YZL
 
         Me.CSPictureBox.Image = My.Resources.YZL
 
@@ -308,7 +308,7 @@ Public Class IREDESQualityReportOutput
 
     Private Sub ZXLRadioButton_CheckedChanged(sender As Object, e As EventArgs) Handles ZXLRadioButton.CheckedChanged
 
-        Ring_CSType = Ring.Transformation.Z_X_L
+        Ring_CSType = Ring.Transformation.ZXL
 
         Me.CSPictureBox.Image = My.Resources.ZXL
 
@@ -318,7 +318,7 @@ Public Class IREDESQualityReportOutput
 
     Private Sub ZYLRadioButton_CheckedChanged(sender As Object, e As EventArgs) Handles ZYLRadioButton.CheckedChanged
 
-        Ring_CSType = Ring.Transformation.Z_Y_L
+        Ring_CSType = Ring.Transformation.ZYL
 
         Me.CSPictureBox.Image = My.Resources.ZYL
 
@@ -328,7 +328,7 @@ Public Class IREDESQualityReportOutput
 
     Private Sub ZminusXLRadioButton_CheckedChanged(sender As Object, e As EventArgs) Handles ZminusXLRadioButton.CheckedChanged
 
-        Ring_CSType = Ring.Transformation.Minus_Z_X_L
+        Ring_CSType = Ring.Transformation.ZminusX
 
         Me.CSPictureBox.Image = My.Resources.ZminusX
 
@@ -338,7 +338,7 @@ Public Class IREDESQualityReportOutput
 
     Private Sub XYRRadioButton_CheckedChanged(sender As Object, e As EventArgs) Handles XYRRadioButton.CheckedChanged
 
-        Ring_CSType = Ring.Transformation.X_Y_R
+        Ring_CSType = Ring.Transformation.XYR
 
         Me.CSPictureBox.Image = My.Resources.XYR
 
@@ -348,7 +348,7 @@ Public Class IREDESQualityReportOutput
 
     Private Sub YXRRadioButton_CheckedChanged(sender As Object, e As EventArgs) Handles YXRRadioButton.CheckedChanged
 
-        Ring_CSType = Ring.Transformation.Y_X_R
+        Ring_CSType = Ring.Transformation.YXR
 
         Me.CSPictureBox.Image = My.Resources.YXR
 
@@ -358,7 +358,7 @@ Public Class IREDESQualityReportOutput
 
     Private Sub XZRRadioButton_CheckedChanged(sender As Object, e As EventArgs) Handles XZRRadioButton.CheckedChanged
 
-        Ring_CSType = Ring.Transformation.X_Z_R
+        Ring_CSType = Ring.Transformation.XZR
 
         Me.CSPictureBox.Image = My.Resources.XZR
 
@@ -368,7 +368,7 @@ Public Class IREDESQualityReportOutput
 
     Private Sub ZXRRadioButton_CheckedChanged(sender As Object, e As EventArgs) Handles ZXRRadioButton.CheckedChanged
 
-        Ring_CSType = Ring.Transformation.Z_X_R
+        Ring_CSType = Ring.Transformation.ZXR
 
         Me.CSPictureBox.Image = My.Resources.ZXR
 
@@ -378,7 +378,7 @@ Public Class IREDESQualityReportOutput
 
     Private Sub YZRRadioButton_CheckedChanged(sender As Object, e As EventArgs) Handles YZRRadioButton.CheckedChanged
 
-        Ring_CSType = Ring.Transformation.Y_Z_R
+        Ring_CSType = Ring.Transformation.YZR
 
         Me.CSPictureBox.Image = My.Resources.YZR
 
@@ -388,7 +388,7 @@ Public Class IREDESQualityReportOutput
 
     Private Sub ZYRRadioButton_CheckedChanged(sender As Object, e As EventArgs) Handles ZYRRadioButton.CheckedChanged
 
-        Ring_CSType = Ring.Transformation.Z_Y_R
+        Ring_CSType = Ring.Transformation.ZYR
 
         Me.CSPictureBox.Image = My.Resources.ZYR
 
@@ -570,7 +570,7 @@ Public Class IREDESQualityReportOutput
         ' Must exist before any prefix, suffix or check handler runs. The prefix and suffix
         ' TextChanged handlers iterate it without a null check, and the six-argument constructor
         ' sets those texts right after this constructor.
-        FileNamePreviews = New ComponentModel.BindingList(Of FileNamePreview)
+        FileNamePreviews = New System.ComponentModel.BindingList(Of FileNamePreview)
 
         With Me.OutputPreviewGridControl
 
@@ -759,55 +759,55 @@ Public Class IREDESQualityReportOutput
 
         Select Case e
 
-            Case Ring.Transformation.Minus_Z_X_L
+            Case Ring.Transformation.ZminusX
                 ZminusXLRadioButton.Checked = True
                 Exit Select
 
-            Case Ring.Transformation.Y_Z_L
+            Case Ring.Transformation.YZL
                 YZLRadioButton.Checked = True
                 Exit Select
 
-            Case Ring.Transformation.Y_X_L
+            Case Ring.Transformation.YXL
                 YXLRadioButton.Checked = True
                 Exit Select
 
-            Case Ring.Transformation.Z_X_L
+            Case Ring.Transformation.ZXL
                 ZXLRadioButton.Checked = True
                 Exit Select
 
-            Case Ring.Transformation.Z_Y_L
+            Case Ring.Transformation.ZYL
                 ZYLRadioButton.Checked = True
                 Exit Select
 
-            Case Ring.Transformation.X_Z_L
+            Case Ring.Transformation.XZL
                 XZLRadioButton.Checked = True
                 Exit Select
 
-            Case Ring.Transformation.X_Y_L
+            Case Ring.Transformation.XYL
                 XYLRadioButton.Checked = True
                 Exit Select
 
-            Case Ring.Transformation.X_Y_R
+            Case Ring.Transformation.XYR
                 XYRRadioButton.Checked = True
                 Exit Select
 
-            Case Ring.Transformation.X_Z_R
+            Case Ring.Transformation.XZR
                 XZRRadioButton.Checked = True
                 Exit Select
 
-            Case Ring.Transformation.Y_X_R
+            Case Ring.Transformation.YXR
                 YXRRadioButton.Checked = True
                 Exit Select
 
-            Case Ring.Transformation.Y_Z_R
+            Case Ring.Transformation.YZR
                 YZRRadioButton.Checked = True
                 Exit Select
 
-            Case Ring.Transformation.Z_X_R
+            Case Ring.Transformation.ZXR
                 ZXRRadioButton.Checked = True
                 Exit Select
 
-            Case Ring.Transformation.Z_Y_R
+            Case Ring.Transformation.ZYR
                 ZYRRadioButton.Checked = True
                 Exit Select
 

@@ -30,7 +30,7 @@ Namespace Commands.Charges
                 ' mode and becomes 2.001 otherwise.
                 If oNewToe < charge.From + MinimumValue Then
                     If Me.UpdateToExactValue = True Then
-                        Throw New Exception(My.Resources.Exceptions.ex_CommandValidationError)
+                        Throw New Exception(My.Resources.UI_Strings.ex_CommandValidationError)
                     Else
                         oNewToe = charge.From + MinimumValue
                     End If
@@ -41,7 +41,7 @@ Namespace Commands.Charges
                     ' The alternative toe is used only in non-exact mode and only when one was
                     ' supplied. A NaN alternative still throws.
                     If Me.UpdateToExactValue = True OrElse Double.IsNaN(oAlternativeToe) Then
-                        Throw New Exception(My.Resources.Exceptions.ex_CommandValidationError)
+                        Throw New Exception(My.Resources.UI_Strings.ex_CommandValidationError)
                     Else
                         oNewToe = oAlternativeToe
                     End If

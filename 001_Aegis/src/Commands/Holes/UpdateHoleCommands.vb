@@ -41,7 +41,7 @@ Namespace Commands.Holes
             MyBase.Execute()
             ' Execute repeats the check so a direct call cannot bypass it. Any nonzero error code
             ' throws.
-            If Not CanExecute() Then Throw New Exception(My.Resources.ErrorStrings.General_CanExecuteReturnedFalse)
+            If Not CanExecute() Then Throw New Exception(My.Resources.UI_Strings.General_CanExecuteReturnedFalse)
             ' This command checks only that the hole exists. Blast, survey and lock state are not
             ' tested for an ID change.
             Hole.UpdateId(NewID)
@@ -98,7 +98,7 @@ Namespace Commands.Holes
 
         Public Overrides Sub Execute()
             MyBase.Execute()
-            If Not CanExecute() Then Throw New Exception(My.Resources.ErrorStrings.General_CanExecuteReturnedFalse)
+            If Not CanExecute() Then Throw New Exception(My.Resources.UI_Strings.General_CanExecuteReturnedFalse)
             Hole.UpdateRotation(NewRotation, RingEntity)
         End Sub
 
@@ -159,7 +159,7 @@ Namespace Commands.Holes
 
         Public Overrides Sub Execute()
             MyBase.Execute()
-            If Not CanExecute() Then Throw New Exception(My.Resources.ErrorStrings.General_CanExecuteReturnedFalse)
+            If Not CanExecute() Then Throw New Exception(My.Resources.UI_Strings.General_CanExecuteReturnedFalse)
             Hole.UpdateTilt(NewTilt, RingEntity)
         End Sub
 
@@ -220,7 +220,7 @@ Namespace Commands.Holes
 
         Public Overrides Sub Execute()
             MyBase.Execute()
-            If Not CanExecute() Then Throw New Exception(My.Resources.ErrorStrings.General_CanExecuteReturnedFalse)
+            If Not CanExecute() Then Throw New Exception(My.Resources.UI_Strings.General_CanExecuteReturnedFalse)
             Hole.UpdateToeOffset(NewToeOffset, RingEntity)
         End Sub
 
@@ -282,7 +282,7 @@ Namespace Commands.Holes
 
         Public Overrides Sub Execute()
             MyBase.Execute()
-            If Not CanExecute() Then Throw New Exception(My.Resources.ErrorStrings.General_CanExecuteReturnedFalse)
+            If Not CanExecute() Then Throw New Exception(My.Resources.UI_Strings.General_CanExecuteReturnedFalse)
             ' The fifth argument is the requested distance and the sixth is False. The
             ' previous-hole command passes True there.
             Extensions.HoleExtensions.UpdateHoleWithDesiredToeSpacing(Hole, RingEntity.RingSet, RingEntity, NextHole,
@@ -351,7 +351,7 @@ Namespace Commands.Holes
 
         Public Overrides Sub Execute()
             MyBase.Execute()
-            If Not CanExecute() Then Throw New Exception(My.Resources.ErrorStrings.General_CanExecuteReturnedFalse)
+            If Not CanExecute() Then Throw New Exception(My.Resources.UI_Strings.General_CanExecuteReturnedFalse)
             ' This is the same call as the next-hole command, except it passes the previous hole,
             ' its distance, and True as the sixth argument.
             Extensions.HoleExtensions.UpdateHoleWithDesiredToeSpacing(Hole, RingEntity.RingSet, RingEntity,

@@ -32,7 +32,7 @@ Namespace Commands.Slots
 
         Public Overrides Sub Execute()
             MyBase.Execute()
-            If Not CanExecute() Then Throw New Exception(My.Resources.ErrorStrings.General_CanExecuteReturnedFalse)
+            If Not CanExecute() Then Throw New Exception(My.Resources.UI_Strings.General_CanExecuteReturnedFalse)
             ' The slot is updated first, and SetActiveSlot runs only after the new offset is
             ' applied.
             Slot.UpdateHorizontalPivotOffset(NewHorizontalPivotOffset, RingEntity)

@@ -60,6 +60,77 @@ Namespace DBAdmin.Calculators
 
 #End Region
 
+#Region "Constructors"
+
+        ''' <summary>
+        ''' Works on the given rock (the caller passes a copy): its measured densities, wave
+        ''' velocities and static strengths are the inputs, the moduli and in-situ strengths follow
+        ''' from them.
+        ''' </summary>
+        Public Sub New(ByVal globalSettings As GlobalSettings, ByVal rock As Rock)
+            InitializeComponent()
+            _global = globalSettings
+            Me.Rock = rock
+            mvcUnitConvertersAndUnitNumericDisplayTextboxes = New List(Of IBaseOrTargetUnit)
+            SetUnits(New VelocityConverter(Velocity.Unit.m_s, Velocity.Unit.ft_s), PWaveVelocityTextbox, SWaveVelocityTextbox)
+            SetUnits(New DensityConverter(Density.Unit.g_cc, Density.Unit.PoundPerCubicFoot), DensityTextbox)
+            SetUnits(New PressureConverter(Pressure.Unit.MPa, Pressure.Unit.psi), StaticCompressiveStrengthTextbox, StaticTensileStrengthTextbox,
+                     InSituCompressiveStrengthTextbox, InsituTensileStrengthTextbox, DynamicCompressiveStrengthTextbox, DynamicTensileStrengthTextbox)
+            SetUnits(New PressureConverter(Pressure.Unit.GPa, Pressure.Unit.Mpsi), YoungsModulusTextbox, BulkModulusTextbox, ShearModulusTextbox)
+            mvcUnitConvertersAndUnitNumericDisplayTextboxes.AddRange({PoissonsRatioTextbox, FractureIndexTextbox})
+            mvbDisplayBaseUnits = _global.ActiveProject.Metric
+            UpdateDisplayBaseUnits()
+            NameInput.Text = rock.Name
+            AliasTextBox.Text = rock.RockAlias
+            TypeTextBox.Text = rock.RockType
+            DataSourceTextBox.Text = rock.DataSource
+            For Each box In {PWaveVelocityTextbox, SWaveVelocityTextbox, DensityTextbox, StaticCompressiveStrengthTextbox, StaticTensileStrengthTextbox}
+                AddHandler box.Validated, AddressOf InputValidated
+            Next
+            ShowRockValues()
+        End Sub
+
+        Private Sub SetUnits(converter As UnitConverter, ParamArray textboxes() As CalteNor.Common.BindingComponents.UnitNumericDisplayTextbox)
+            For Each textbox In textboxes
+                ' A converter is taken only while the box shows base units.
+                textbox.DisplayBaseUnits = True
+                textbox.Units = CType(converter.Clone(), UnitConverter)
+                mvcUnitConvertersAndUnitNumericDisplayTextboxes.Add(textbox)
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' Takes the inputs into the rock, works out what follows from them and shows the result.
+        ''' </summary>
+        Private Sub InputValidated(sender As Object, e As EventArgs)
+            Rock.DensityDataSet.TrySetValue(DensityTextbox.Value)
+            Rock.PWaveVelocityDataSet.TrySetValue(PWaveVelocityTextbox.Value)
+            Rock.SWaveVelocityDataSet.TrySetValue(SWaveVelocityTextbox.Value)
+            Rock.StaticCompressiveStrength = StaticCompressiveStrengthTextbox.Value
+            Rock.StaticTensileStrength = StaticTensileStrengthTextbox.Value
+            UUBase.Common.Core.Rock.UpdateCalculations(Rock)
+            ShowRockValues()
+        End Sub
+
+        Private Sub ShowRockValues()
+            PWaveVelocityTextbox.Value = Rock.PWaveVelocity
+            SWaveVelocityTextbox.Value = Rock.SWaveVelocity
+            DensityTextbox.Value = Rock.Density
+            StaticCompressiveStrengthTextbox.Value = Rock.StaticCompressiveStrength
+            StaticTensileStrengthTextbox.Value = Rock.StaticTensileStrength
+            InSituCompressiveStrengthTextbox.Value = Rock.InsituCompressiveStrength
+            InsituTensileStrengthTextbox.Value = Rock.InsituTensileStrength
+            DynamicCompressiveStrengthTextbox.Value = Rock.DynamicCompressiveStrength
+            DynamicTensileStrengthTextbox.Value = Rock.DynamicTensileStrength
+            YoungsModulusTextbox.Value = Rock.YoungsModulus
+            BulkModulusTextbox.Value = Rock.BulkModulus
+            ShearModulusTextbox.Value = Rock.ShearModulus
+            PoissonsRatioTextbox.Value = Rock.PoissonsRatio
+            FractureIndexTextbox.Value = Rock.FractureIndex
+        End Sub
+
+#End Region
+
 #Region "Methods - Private"
 
         Private Sub okButton_Click(sender As Object, e As EventArgs) Handles okButton.Click

@@ -151,9 +151,9 @@ Partial Class DetonatorForm3
         'btn_save_to_db
         '
         Me.btn_save_to_db.BeginGroup = True
-        Me.btn_save_to_db.Image = My.Resources.My_Project_Resources.detonator_add_16x16
+        Me.btn_save_to_db.Image = My.Resources.Resources.detonator_add_16x16
         Me.btn_save_to_db.Name = "btn_save_to_db"
-        Me.SuperTooltip1.SetSuperTooltip(Me.btn_save_to_db, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("btn_save_to_db.SuperTooltip"), resources.GetString("btn_save_to_db.SuperTooltip1"), resources.GetString("btn_save_to_db.SuperTooltip2"), My.Resources.My_Project_Resources.detonator_database_add_48x48, CType(resources.GetObject("btn_save_to_db.SuperTooltip5"), System.Drawing.Image), CType((resources.GetObject("btn_save_to_db.SuperTooltip3")), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.btn_save_to_db, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("btn_save_to_db.SuperTooltip"), resources.GetString("btn_save_to_db.SuperTooltip1"), resources.GetString("btn_save_to_db.SuperTooltip2"), My.Resources.Resources.detonator_database_add_48x48, CType(resources.GetObject("btn_save_to_db.SuperTooltip5"), System.Drawing.Image), CType((resources.GetObject("btn_save_to_db.SuperTooltip3")), DevComponents.DotNetBar.eTooltipColor)))
         '
         'btn_help
         '
@@ -210,7 +210,7 @@ Partial Class DetonatorForm3
         Me.dui_slack.LeaveSpaceForPushButton = False
         resources.ApplyResources(Me.dui_slack, "dui_slack")
         Me.dui_slack.Name = "dui_slack"
-        Me.dui_slack.NumberOfSignificantDigits = 3
+        Me.dui_slack.DisplayedDigits = 3
         Me.dui_slack.PushButtonImage = Nothing
         Me.dui_slack.WidthOfUnitSelector = 58
         '
@@ -242,7 +242,7 @@ Partial Class DetonatorForm3
         '
         'PictureBox2
         '
-        Me.PictureBox2.Image = My.Resources.My_Project_Resources.Detonator_X
+        Me.PictureBox2.Image = My.Resources.Resources.Detonator_X
         resources.ApplyResources(Me.PictureBox2, "PictureBox2")
         Me.PictureBox2.Name = "PictureBox2"
         Me.PictureBox2.TabStop = False
@@ -258,7 +258,7 @@ Partial Class DetonatorForm3
         Me.dui_max_delay.LeaveSpaceForPushButton = False
         resources.ApplyResources(Me.dui_max_delay, "dui_max_delay")
         Me.dui_max_delay.Name = "dui_max_delay"
-        Me.dui_max_delay.NumberOfSignificantDigits = 3
+        Me.dui_max_delay.DisplayedDigits = 3
         Me.dui_max_delay.PushButtonImage = Nothing
         Me.dui_max_delay.WidthOfUnitSelector = 58
         '
@@ -273,7 +273,7 @@ Partial Class DetonatorForm3
         Me.dui_delay_scatter.LeaveSpaceForPushButton = False
         resources.ApplyResources(Me.dui_delay_scatter, "dui_delay_scatter")
         Me.dui_delay_scatter.Name = "dui_delay_scatter"
-        Me.dui_delay_scatter.NumberOfSignificantDigits = 3
+        Me.dui_delay_scatter.DisplayedDigits = 3
         Me.dui_delay_scatter.PushButtonImage = Nothing
         Me.dui_delay_scatter.WidthOfUnitSelector = 58
         '
@@ -499,7 +499,7 @@ Partial Class DetonatorForm3
         '
         'PictureBox1
         '
-        Me.PictureBox1.Image = My.Resources.My_Project_Resources.AEGIS_ExplosiveSuppliers_48x48
+        Me.PictureBox1.Image = My.Resources.Resources.AEGIS_ExplosiveSuppliers_48x48
         resources.ApplyResources(Me.PictureBox1, "PictureBox1")
         Me.PictureBox1.Name = "PictureBox1"
         Me.PictureBox1.TabStop = False

@@ -13,6 +13,29 @@ Public Class DetonatorForm3
 
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
+    ''' <summary>
+    ''' Shows the detonator for editing, or, read-only, with the button that adds it to the
+    ''' database.
+    ''' </summary>
+    Public Sub New(ByVal globalSettings As GlobalSettings, ByVal item As UUBase.Common.Core.Detonator, ByVal isReadOnly As Boolean)
+        InitializeComponent()
+        _global = globalSettings
+        Detonator = item
+        DisplayItem = item
+        grid_name_and_id.BindDetonator(item)
+        LegLengthsChartControl1.Detonator = item
+        SetDataBindings()
+        SetUpPyrotechnicDelayTable()
+        SetUpLegLenthTable()
+        HandleDisplayBaseUnitsChange()
+        ToggleReadOnlyState(item.IsPyrotechnic)
+        TogglePyrotechnicDelaysState(Not item.IsPyrotechnic)
+        btn_save_to_db.Visible = isReadOnly
+        For Each panel As Control In {panel_identification, panel_characteristics, panel_leg_lengths, panel_pyro}
+            panel.Enabled = Not isReadOnly
+        Next
+    End Sub
+
     Protected Sub OnPropertyChanged(propertyName As String)
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyName))
     End Sub
@@ -51,21 +74,21 @@ Public Class DetonatorForm3
         'Handle outside of the table
         ControlExtensions.Initialize(New DoubleUnitInput3() {dui_delay_scatter}, New PercentConverter(Percent.Unit.Decimal), 0, 1)
         ControlExtensions.Initialize(New DoubleUnitInput3() {dui_max_delay}, New TimeConverter(Time.Unit.millisecond), 1, 0)
-        dui_slack.Initialize(New LengthConverter(Length.Unit.ft, Length.Unit.kft), 1, 3, DisplayBaseUnits, 2)
+        ControlExtensions.Initialize(dui_slack, New LengthConverter(Length.Unit.ft, Length.Unit.kft), 1, 3, DisplayBaseUnits, 2)
 
     End Sub
 
     ''' <summary>
     ''' Overloads hides the inherited member by name. This form reports False.
     ''' </summary>
-    Public Overloads ReadOnly Property AllowMultipleInstances As Boolean
+    Public Overloads ReadOnly Property AllowMultipleInstances As Boolean Implements ITabbedDocument.AllowMultipleInstances
         Get
             Return False
         End Get
     End Property
 
     Public Property DisplayItem As Object Implements ITabbedDocument.DisplayItem
-    Public Property GridControl As Stroma.Grid.GridControl
+    Public Property GridControl As Stroma.Grid.GridControl Implements ITabbedDocument.GridControl
 
     Public Const PI_DETONATOR = "Detonator"
     Private _detonator As UUBase.Common.Core.Detonator
@@ -145,7 +168,7 @@ Public Class DetonatorForm3
     End Sub
 
     Private Sub btn_options_ShowUnitSelectorsCheckedChanged(sender As Object, e As EventArgs) Handles btn_options.ShowUnitSelectorsCheckedChanged
-        Me.ShowUnitSelectors(btn_options.ShowUnitSelectorsChecked)
+        ShowUnitSelectors(Me, btn_options.ShowUnitSelectorsChecked)
         Me.LegLengthsChartControl1.DisplayUnitSelector = btn_options.ShowUnitSelectorsChecked
         Me.PyrotechnicDelaysChartControl1.DisplayUnitSelector = btn_options.ShowUnitSelectorsChecked
 
@@ -159,18 +182,18 @@ Public Class DetonatorForm3
         If Me._ShownMaxDecimals < 15 Then
             Me._ShownMaxDecimals += 1
         End If
-        Me.ChangeNumberOfDecimals(Me._ShownMaxDecimals)
+        ChangeNumberOfDecimals(Me, Me._ShownMaxDecimals)
     End Sub
 
     Private Sub btn_decrease_digits_Click(sender As Object, e As EventArgs) Handles btn_decrease_digits.Click
         If Me._ShownMaxDecimals > 0 Then
             Me._ShownMaxDecimals -= 1
         End If
-        Me.ChangeNumberOfDecimals(Me._ShownMaxDecimals)
+        ChangeNumberOfDecimals(Me, Me._ShownMaxDecimals)
     End Sub
 
     Private Sub btn_options_ShowTrailingZerosCheckedChanged(sender As Object, e As EventArgs) Handles btn_options.ShowTrailingZerosCheckedChanged
-        Me.ShowTrailingZeros(btn_options.ShowTrailingZeroesChecked)
+        ShowTrailingZeros(Me, btn_options.ShowTrailingZeroesChecked)
         Me.LegLengthsChartControl1.DisplayTrailingZeros = btn_options.ShowTrailingZeroesChecked
     End Sub
 
@@ -220,19 +243,19 @@ Public Class DetonatorForm3
         ' binding is added. The bindings capture Me.Detonator as it is now and must be set up
         ' again when Detonator is replaced.
         Me.DataBindings.Clear()
-        Me.DataBindings.Add(New Binding(PI_DISPLAYBASEUNITS, _global.ActiveProject, Project.PI_PREFERS_BASEUNITS, True, DataSourceUpdateMode.OnPropertyChanged))
+        Me.DataBindings.Add(New Binding(PI_DISPLAYBASEUNITS, _global.ActiveProject, Project.METRIC_PROPERTY_IDENTIFIER, True, DataSourceUpdateMode.OnPropertyChanged))
 
         Me.DataBindings.Add(New Binding(PI_DOCUMENTTABNAME, Me.Detonator, Detonator.PI_NAME, True, DataSourceUpdateMode.OnPropertyChanged))
 
         Me.PyrotechnicDelaysChartControl1.DataBindings.Clear()
-        Me.PyrotechnicDelaysChartControl1.DataBindings.Add(New Binding(PI_DISPLAYBASEUNITS, _global.ActiveProject, Project.PI_PREFERS_BASEUNITS, True, DataSourceUpdateMode.OnPropertyChanged))
+        Me.PyrotechnicDelaysChartControl1.DataBindings.Add(New Binding(PI_DISPLAYBASEUNITS, _global.ActiveProject, Project.METRIC_PROPERTY_IDENTIFIER, True, DataSourceUpdateMode.OnPropertyChanged))
         Me.LegLengthsChartControl1.DataBindings.Clear()
-        Me.LegLengthsChartControl1.DataBindings.Add(New Binding(PI_DISPLAYBASEUNITS, _global.ActiveProject, Project.PI_PREFERS_BASEUNITS, True, DataSourceUpdateMode.OnPropertyChanged))
+        Me.LegLengthsChartControl1.DataBindings.Add(New Binding(PI_DISPLAYBASEUNITS, _global.ActiveProject, Project.METRIC_PROPERTY_IDENTIFIER, True, DataSourceUpdateMode.OnPropertyChanged))
         Me.dui_delay_scatter.DataBindings.Clear()
         ' Scatter, maximum delay and slack write back when the control validates. The other fields
         ' write back on every property change.
         Me.dui_delay_scatter.DataBindings.Add( _
-            New Binding(CalteNor.DoubleUnitInput.PI_VALUE, _
+            New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, _
                         Me.Detonator, _
                         Detonator.PI_DELAY_SCATTER, _
                         True, _
@@ -240,7 +263,7 @@ Public Class DetonatorForm3
 
         Me.dui_max_delay.DataBindings.Clear()
         Me.dui_max_delay.DataBindings.Add( _
-            New Binding(CalteNor.DoubleUnitInput.PI_VALUE, _
+            New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, _
                         Me.Detonator, _
                         Detonator.PI_ELECTRONIC_MAX_DELAY, _
                         True, _
@@ -248,30 +271,30 @@ Public Class DetonatorForm3
 
         Me.dui_slack.DataBindings.Clear()
         Me.dui_slack.DataBindings.Add( _
-            New Binding(CalteNor.DoubleUnitInput.PI_VALUE, _
+            New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, _
                         Me.Detonator, _
                         Detonator.PI_SLACK_LOAD_CORRECTION, _
                         True, _
                         DataSourceUpdateMode.OnValidation))
 
         Me.rdo_non_electronic.DataBindings.Clear()
-        Me.rdo_non_electronic.DataBindings.Add(New Binding(CheckBoxX.PI_CHECKED, Me.Detonator, Detonator.PI_IS_PYROTECHNIC, True, DataSourceUpdateMode.OnPropertyChanged))
+        Me.rdo_non_electronic.DataBindings.Add(New Binding(NameOf(rdo_non_electronic.Checked), Me.Detonator, Detonator.PI_IS_PYROTECHNIC, True, DataSourceUpdateMode.OnPropertyChanged))
 
 
         Me.DetonatorColorPicker.DataBindings.Clear()
-        Me.DetonatorColorPicker.DataBindings.Add(New Binding(CustomColorPickerButton.PI_COLOR, Me.Detonator, Detonator.PI_DETONATORCOLOR, True, DataSourceUpdateMode.OnPropertyChanged))
+        Me.DetonatorColorPicker.DataBindings.Add(New Binding(CustomColorPickerButton.PI_SELECTED_COLOR, Me.Detonator, Detonator.PI_DETONATORCOLOR, True, DataSourceUpdateMode.OnPropertyChanged))
 
         Me.MiningMethodTextBox.DataBindings.Clear()
-        Me.MiningMethodTextBox.DataBindings.Add(New Binding(TextBoxX.PI_TEXT, Me.Detonator, Detonator.PI_MINING_METHOD, True, DataSourceUpdateMode.OnPropertyChanged))
+        Me.MiningMethodTextBox.DataBindings.Add(New Binding(NameOf(ColorTextBox.Text), Me.Detonator, Detonator.PI_MINING_METHOD, True, DataSourceUpdateMode.OnPropertyChanged))
 
         Me.ManufacturerNameTextBox.DataBindings.Clear()
-        Me.ManufacturerNameTextBox.DataBindings.Add(New Binding(TextBoxX.PI_TEXT, Me.Detonator, Detonator.PI_MANUFACTURER_NAME, True, DataSourceUpdateMode.OnPropertyChanged))
+        Me.ManufacturerNameTextBox.DataBindings.Add(New Binding(NameOf(ColorTextBox.Text), Me.Detonator, Detonator.PI_MANUFACTURER_NAME, True, DataSourceUpdateMode.OnPropertyChanged))
 
         Me.txt_comments1.DataBindings.Clear()
-        Me.txt_comments1.DataBindings.Add(New Binding(EnhancedRichTextbox.PI_RTF, Me.Detonator, Detonator.PI_COMMENTS, True, DataSourceUpdateMode.OnPropertyChanged))
+        Me.txt_comments1.DataBindings.Add(New Binding(EnhancedRichTextbox.PI_RICH_TEXT, Me.Detonator, Detonator.PI_COMMENTS, True, DataSourceUpdateMode.OnPropertyChanged))
 
         Me.ColorTextBox.DataBindings.Clear()
-        Me.ColorTextBox.DataBindings.Add(New Binding(TextBoxX.PI_TEXT, Me.Detonator, Detonator.PI_DETONATORCOLOR_DESCRIPTION, True, DataSourceUpdateMode.OnPropertyChanged))
+        Me.ColorTextBox.DataBindings.Add(New Binding(NameOf(ColorTextBox.Text), Me.Detonator, Detonator.PI_DETONATORCOLOR_DESCRIPTION, True, DataSourceUpdateMode.OnPropertyChanged))
 
     End Sub
 

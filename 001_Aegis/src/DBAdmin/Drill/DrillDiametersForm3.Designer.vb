@@ -245,7 +245,7 @@ Partial Class DrillDiametersForm3
         Me.BitDiameterGridControl.DataSource = Nothing
         Me.BitDiameterGridControl.DefaultRowHeight = 0
         Me.BitDiameterGridControl.DisplayBaseUnits = False
-        Me.BitDiameterGridControl.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.ComplexGridStrokeMoreDetail
+        Me.BitDiameterGridControl.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.Both
         Me.BitDiameterGridControl.GridTitle = Nothing
         Me.BitDiameterGridControl.HScrollOffset = 0
         Me.BitDiameterGridControl.InitialActiveRow = DevComponents.DotNetBar.SuperGrid.RelativeRow.FirstRow

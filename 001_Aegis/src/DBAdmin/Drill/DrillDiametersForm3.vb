@@ -133,7 +133,7 @@ Public Class DrillDiametersForm3
             AllAvailBitDataGrid.AddRange(AvailBitDataGrid)
         End If
 
-        SetGridDataSource(BitDiameterGridControl, AllAvailBitDataGrid)
+        q.EnumerableEx.Grid_Refill(BitDiameterGridControl, AllAvailBitDataGrid)
     End Sub
 
     Private Sub ButtonItem1_Click(ByVal a As Object, ByVal b As EventArgs) Handles PrintButton.Click
@@ -161,7 +161,7 @@ Public Class DrillDiametersForm3
     End Sub
 
     Private Sub HandleHelpRequested(ByVal a As Object, ByVal b As CancelEventArgs)
-        ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_ACTIVE_DRILL_INFORMATION_WINDOW)
+        AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_ACTIVE_DRILL_INFORMATION_WINDOW)
     End Sub
 
     Private Sub AvailBitDataGrid_BeforeEdit(ByVal sender As Object,

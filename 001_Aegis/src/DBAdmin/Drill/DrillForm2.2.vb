@@ -17,7 +17,6 @@ Partial Public Class DrillForm2
     Private workingDrillRig As UUBase.Common.Core.DrillRig
     Private _DocumentTabName As String
     Private _displayBaseUnits As Boolean
-    Private _GridControl As Stroma.Grid.GridControl
 #End Region
 
 #Region "IBaseOrTargetUnit Implementation"
@@ -73,8 +72,6 @@ Partial Public Class DrillForm2
         End Set
     End Property
 
-    Public Event PropertyChanged As PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
-
     ' Create the OnPropertyChanged method to raise the event
     Protected Sub OnPropertyChanged(ByVal propertyName As String)
         ' RaiseEvent does nothing when no handler is attached, so no null check is needed.
@@ -93,12 +90,6 @@ Partial Public Class DrillForm2
     End Property
 
     Public Property DisplayItem As Object Implements ITabbedDocument.DisplayItem
-
-    Public ReadOnly Property GridControl As Stroma.Grid.GridControl Implements ITabbedDocument.GridControl
-        Get
-            Return _GridControl
-        End Get
-    End Property
 #End Region
 
 #Region "IS tab page"

@@ -27,7 +27,7 @@ Partial Public Class DrillForm2
 
 #Region "Bit Diameters"
 
-    Public Property GridControl As Stroma.Grid.GridControl
+    Public Property GridControl As Stroma.Grid.GridControl Implements ITabbedDocument.GridControl
 
     Private Sub InitializeGridControl()
         Dim width As Integer
@@ -39,22 +39,22 @@ Partial Public Class DrillForm2
         With BitDiameterGridControl
             ' Diameters convert between thirty-seconds and millimetres and are rounded to the
             ' nearest tenth.
-            .AddUnitBindingColumn(My.Resources.UI_Strings.str_Hole_Diameter, Constants.HOLE_DIAMETER, UUBase.Common.Math.Rounding.GetRoundingToNearestTenth, New UUBase.Common.Math.Units.LengthConverter(Length.Unit.ThirtySecond, Length.Unit.Millimeter), True, False, headerAlignment, cellAlignment)
-            .AdjustColumnWidth(Constants.HOLE_DIAMETER, width)
+            .AddUnitBindingColumn(My.Resources.UI_Strings.str_Hole_Diameter, NameOf(DrillRigHoleDiameter.HoleDiameter), UUBase.Common.Math.Rounding.GetRoundingToNearestTenth, New UUBase.Common.Math.Units.LengthConverter(Length.Unit.ThirtySecond, Length.Unit.Millimeter), True, False, headerAlignment, cellAlignment)
+            .AdjustColumnWidth(NameOf(DrillRigHoleDiameter.HoleDiameter), width)
 
             ' Drilling time is in minutes per metre or per foot.
-            .AddUnitBindingColumn(My.Resources.UI_Strings.str_Time_per_Length, Constants.TIME_PER_LENGTH, UUBase.Common.Math.Rounding.GetRoundingToNearestTenth, New UUBase.Common.Math.Units.FixedUnitPerLengthConverter(My.Resources.UI_Strings.str_minute, Length.Unit.Meter, Length.Unit.Foot), True, True, headerAlignment, cellAlignment)
-            .AdjustColumnWidth(Constants.TIME_PER_LENGTH, width)
+            .AddUnitBindingColumn(My.Resources.UI_Strings.str_Time_per_Length, NameOf(DrillRigHoleDiameter.TimePerLength), UUBase.Common.Math.Rounding.GetRoundingToNearestTenth, New UUBase.Common.Math.Units.FixedUnitPerLengthConverter(My.Resources.UI_Strings.str_minute, Length.Unit.Meter, Length.Unit.Foot), True, True, headerAlignment, cellAlignment)
+            .AdjustColumnWidth(NameOf(DrillRigHoleDiameter.TimePerLength), width)
         End With
     End Sub
 
-    Private Sub BitDiameterGridContextMenu_Popup(ByVal sender As Object, ByVal e As CancelEventArgs)
+    Private Sub BitDiameterGridContextMenu_Popup(ByVal sender As Object, ByVal e As CancelEventArgs) Handles DiametersContextMenuStrip.Opening
         ' Delete is offered only when at least one row is selected.
         Dim popupMenuEnable = BitDiameterGridControl.SelectedElementsCount() > 0
         Me.DeleteToolStripMenuItem.Enabled = popupMenuEnable
     End Sub
 
-    Private Sub AddNewBitDiameterButton_Click(sender As Object, e As EventArgs)
+    Private Sub AddNewBitDiameterButton_Click(sender As Object, e As EventArgs) Handles AddBitDiameterButton.Click
         AddNewBitDiameter()
     End Sub
 
@@ -66,7 +66,7 @@ Partial Public Class DrillForm2
         Me.DrillRig.AvailableHoleDiameters.Add(New DrillRigHoleDiameter())
         ' The whole list is reloaded and then re-sorted, so the new row appears at its sorted
         ' position rather than at the end.
-        Me.BitDiameterGridControl.LoadListIntoGrid(Of DrillRigHoleDiameter)(Me.DrillRig.AvailableHoleDiameters)
+        q.EnumerableEx.Grid_Refill(Me.BitDiameterGridControl, Me.DrillRig.AvailableHoleDiameters)
         SortGridByDiameter()
     End Sub
 
@@ -79,7 +79,7 @@ Partial Public Class DrillForm2
             For Each e As DrillRigHoleDiameter In selectedElements
                 Me.DrillRig.AvailableHoleDiameters.Remove(e)
             Next
-            Me.BitDiameterGridControl.LoadListIntoGrid(Of DrillRigHoleDiameter)(Me.DrillRig.AvailableHoleDiameters)
+            q.EnumerableEx.Grid_Refill(Me.BitDiameterGridControl, Me.DrillRig.AvailableHoleDiameters)
             SortGridByDiameter()
         End If
     End Sub
@@ -117,10 +117,10 @@ Partial Public Class DrillForm2
             (From e In conventions
              Where e IsNot Nothing
              Order By e.ToString()
-             Select New ComboBoxDataView(Of AngularConverter)(e.ToString(), e))
+             Select New ComboBoxDataView(Of AngularConverter) With {.Display = e.ToString(), .Value = e})
 
-        Me.DumpConventionCombobox.DisplayMember = "Value"
-        Me.DumpConventionCombobox.ValueMember = "Key"
+        Me.DumpConventionCombobox.DisplayMember = "Display"
+        Me.DumpConventionCombobox.ValueMember = "Value"
         Me.DumpConventionCombobox.EnableResizableDropDown = True
         Me.DumpConventionCombobox.DataSource = convertersForBinding.ToList
         Me.DumpConventionCombobox.AdjustDropDownWidth()
@@ -128,7 +128,7 @@ Partial Public Class DrillForm2
             ' Setting SelectedValue in code does not raise SelectionChangeCommitted, so the
             ' handler is called directly.
             Me.DumpConventionCombobox.SelectedValue = Me.m_DrillRig.DumpAngularConvention
-            DumpConventionSelectionChanged(Me.m_DrillRig.DumpAngularConvention)
+            SetAngularIsCharacteristic(Me.m_DrillRig.DumpAngularConvention)
         End If
     End Sub
 
@@ -153,10 +153,10 @@ Partial Public Class DrillForm2
             (From e In conventions
              Where e IsNot Nothing
              Order By e.ToString()
-             Select New ComboBoxDataView(Of AngularConverter)(e.ToString(), e))
+             Select New ComboBoxDataView(Of AngularConverter) With {.Display = e.ToString(), .Value = e})
 
-        Me.RotationConventionCombobox.DisplayMember = "Value"
-        Me.RotationConventionCombobox.ValueMember = "Key"
+        Me.RotationConventionCombobox.DisplayMember = "Display"
+        Me.RotationConventionCombobox.ValueMember = "Value"
         Me.RotationConventionCombobox.EnableResizableDropDown = True
         Me.RotationConventionCombobox.DataSource = convertersForBinding.ToList
         Me.RotationConventionCombobox.AdjustDropDownWidth()
@@ -164,7 +164,7 @@ Partial Public Class DrillForm2
         ' called directly.
         If Me.m_DrillRig.RotationAngularConvention IsNot Nothing Then
             Me.RotationConventionCombobox.SelectedValue = Me.m_DrillRig.RotationAngularConvention
-            RotationConventionSelectionChanged(Me.m_DrillRig.RotationAngularConvention)
+            SetRotationAngularIsCharacteristic(Me.m_DrillRig.RotationAngularConvention)
         End If
     End Sub
 
@@ -291,7 +291,7 @@ Partial Public Class DrillForm2
         If Me.RotationConventionCombobox.SelectedItem IsNot Nothing Then
             rotationConvention = CType(RotationConventionCombobox.SelectedValue, AngularConverter)
             m_DrillRig.RotationAngularConvention = rotationConvention
-            RotationConventionSelectionChanged(rotationConvention)
+            SetRotationAngularIsCharacteristic(rotationConvention)
         End If
     End Sub
 
@@ -299,11 +299,11 @@ Partial Public Class DrillForm2
 
 #Region "Dump Conventions Buttons"
 
-    Private Sub AddDump(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub AddDump(ByVal sender As Object, ByVal e As EventArgs) Handles AddNewDumpButton.Click
         AddNewDumpConvention()
     End Sub
 
-    Private Sub EditDump(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub EditDump(ByVal sender As Object, ByVal e As EventArgs) Handles EditDumpButton.Click
         EditDumpConvention()
     End Sub
 

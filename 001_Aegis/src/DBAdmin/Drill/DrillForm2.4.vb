@@ -12,9 +12,9 @@ Imports Guid = System.Guid
 
 Namespace DBAdmin.Drill
 Partial Public Class DrillForm2
-    Inherits Aegis.DBAdmin.ChildFormSuperClass
+    Inherits ChildFormSuperClass
     Implements UUBase.Common.Math.Units.IBaseOrTargetUnit
-    Implements DevComponents.DotNetBar.ITabbedDocument
+    Implements ITabbedDocument
     Implements INotifyPropertyChanged 'Implement the INotifyPropertyChanged interface for data binding
 
 #Region "Event Handlers (Private Methods) "
@@ -36,7 +36,7 @@ Partial Public Class DrillForm2
         lNewConvention = CType(DumpConventionCombobox.SelectedValue, AngularConverter)
 
         ' The convention is stored on the drill first, and then applied to the limit textboxes.
-        LoadedDrill.DumpAngularConvention = lNewConvention
+        DrillRig.DumpAngularConvention = lNewConvention
 
 
         SetAngularIsCharacteristic(lNewConvention)
@@ -78,7 +78,7 @@ Partial Public Class DrillForm2
 
     End Sub
 
-    Private Sub BitDiameterGrid_SelectionChanged()
+    Private Sub BitDiameterGrid_SelectionChanged() Handles BitDiameterGridControl.SelectionChanged
         'Set state of remove collection button
         RemoveSelectedBitDiameterButton.Enabled = BitDiameterGridControl.SelectedElements.Count > 0
 
@@ -91,9 +91,9 @@ Partial Public Class DrillForm2
     ''' <summary>
     ''' The checkbox means "apply limits", so the stored ignore flag is its inverse.
     ''' </summary>
-    Private Sub ApplyRotationLimitsGroupbox_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ApplyRotationLimitsGroupbox_CheckedChanged(sender As Object, e As EventArgs) Handles ApplyRotationLimitsGroupbox.CheckChanged
         'Flip the boolean, which means the limits on rotation will be ignored
-        LoadedDrill.IgnoreRotationLimit = Not ApplyRotationLimitsGroupbox.Checked
+        DrillRig.IgnoreRotationLimit = Not ApplyRotationLimitsGroupbox.Checked
     End Sub
 
 
@@ -108,7 +108,7 @@ Partial Public Class DrillForm2
         ' setting does not fire the change handler.
         AddHandler UseFixedPivotsCheckBox.CheckedChanged, AddressOf UseFixedPivotsCheckBox_CheckedChanged
 
-        AddHandler FixedPivotGrid.RowSetDefaultValues, AddressOf FixedPivotGrid_RowSetDefaultValues
+        AddHandler FixedPivotGrid.RowSetDefaultValues, AddressOf FixedPivotGrid_GridRowSetDefaultValues
 
         LoadFixedPivots()
 
@@ -175,11 +175,11 @@ Partial Public Class DrillForm2
         ClearGrid(lGrid)
 
         'Apply settings
-        lGrid.Columns("NeutralAngle").CellStyles.Default.Alignment = DevComponents.DotNetBar.SuperGrid.Style.Alignment.MiddleCenter
-        lGrid.Columns("NeutralOffset").CellStyles.Default.Alignment = DevComponents.DotNetBar.SuperGrid.Style.Alignment.MiddleCenter
+        lGrid.Columns("FixedPivotCoordinate").CellStyles.Default.Alignment = DevComponents.DotNetBar.SuperGrid.Style.Alignment.MiddleCenter
+        lGrid.Columns("FixedPivotNeutralRotationDistance").CellStyles.Default.Alignment = DevComponents.DotNetBar.SuperGrid.Style.Alignment.MiddleCenter
 
 
-        Dim lMaxHoleRadiusColumn As GridColumn = lGrid.Columns("MaximumHoleCount")
+        Dim lMaxHoleRadiusColumn As GridColumn = lGrid.Columns("HorizontalOffsetC")
         lMaxHoleRadiusColumn.CellStyles.Default.Alignment = DevComponents.DotNetBar.SuperGrid.Style.Alignment.MiddleCenter
 
         lMaxHoleRadiusColumn.EditorType = GetType(GridNumericUpDownEditControl)
@@ -193,12 +193,12 @@ Partial Public Class DrillForm2
 
 
         'Nothing more to show if the drill has no fixed pivots
-        If LoadedDrill Is Nothing OrElse LoadedDrill.FixedPivots Is Nothing OrElse LoadedDrill.FixedPivots.Count = 0 Then
+        If DrillRig Is Nothing OrElse DrillRig.FixedPivots Is Nothing OrElse DrillRig.FixedPivots.Count = 0 Then
             Exit Sub
         Else
 
             Dim lRow As GridRow
-            Using lEnumerator As IEnumerator(Of Pivot) = LoadedDrill.FixedPivots.GetEnumerator
+            Using lEnumerator As IEnumerator(Of Pivot) = DrillRig.FixedPivots.GetEnumerator
 
                 Dim lAngle As Double
                 Dim lDistance As Double
@@ -311,11 +311,11 @@ Partial Public Class DrillForm2
         lSelectAllMenuButton.BeginGroup = True
         AddHandler lSelectAllMenuButton.Click, AddressOf SelectAllOnFixedPivotGrid
 
-        mZigGridContextMenu = New ButtonItem
-        mZigGridContextMenu.SubItems.AddRange(New BaseItem() {lInsertMenuButton, lDeleteMenuButton, lCopyMenuButton, lPasteMenuButton, lSelectAllMenuButton})
+        mAddCommandBarItem = New ButtonItem
+        mAddCommandBarItem.SubItems.AddRange(New BaseItem() {lInsertMenuButton, lDeleteMenuButton, lCopyMenuButton, lPasteMenuButton, lSelectAllMenuButton})
 
-        mContextMenuBar = New ContextMenuBar
-        mContextMenuBar.Items.Add(mZigGridContextMenu)
+        mSuperGridContextMenuBar = New ContextMenuBar
+        mSuperGridContextMenuBar.Items.Add(mAddCommandBarItem)
 
     End Sub
 
@@ -331,11 +331,11 @@ Partial Public Class DrillForm2
 
 
     Private Sub CopyMenuOption(sender As Object, e As EventArgs)
-        CopyFixedPivots()
+        FixedPivotGrid_CopySelectedToClipboard()
     End Sub
 
     Private Sub PasteMenuOption(sender As Object, e As EventArgs)
-        PasteFixedPivots()
+        FixedPivotGrid_PasteFromClipboard()
     End Sub
 
     Private Sub SelectAllOnFixedPivotGrid(sender As Object, e As EventArgs)
@@ -348,7 +348,7 @@ Partial Public Class DrillForm2
 
     End Sub
 
-    Private Sub SuperGrid1_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub SuperGrid1_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles FixedPivotGrid.MouseDown
 
         Dim lElement As Object
         Dim lGrid As GridPanel
@@ -371,12 +371,12 @@ Partial Public Class DrillForm2
 
                 ' The menu is built once, on the first right-click over a cell, and reused after
                 ' that.
-                If mZigGridContextMenu Is Nothing Then
+                If mAddCommandBarItem Is Nothing Then
                     CreateContextMenu()
                 End If
 
                 'Pop up the menugrid
-                mZigGridContextMenu.Popup(Control.MousePosition)
+                mAddCommandBarItem.Popup(Control.MousePosition)
 
             End If
 

@@ -207,7 +207,7 @@ Partial Public Class DrillForm2
     End If
   End Sub
 
-  Private Sub HoleDiameterGrid_AfterEdit(ByVal sender As Object, ByVal e As Stroma.Grid.AfterEditEventArgs)
+  Private Sub HoleDiameterGrid_AfterEdit(ByVal sender As Object, ByVal e As Stroma.Grid.AfterEditEventArgs) Handles BitDiameterGridControl.AfterEdit
     If _global.ActiveProject.ActiveScenario Is Nothing OrElse _global.ActiveProject.ActiveScenario.ActiveRingSet Is Nothing Then Return
     ' Only edits whose DataItem is empty are checked; all others pass without a check.
     If String.Compare(e.DataItem, "", True) <> 0 Then Return
@@ -227,7 +227,7 @@ Partial Public Class DrillForm2
 
   Private Sub UseFixedPivotsCheckBox_CheckedChanged()
     Me.DrillRig.UseFixedPivots = Me.UseFixedPivotsCheckBox.Checked
-    zfi(Me.UseFixedPivotsCheckBox.Checked)
+    SetFixedPivotControlStatus(Me.UseFixedPivotsCheckBox.Checked)
   End Sub
 
 End Class

@@ -1084,7 +1084,7 @@ Namespace DBAdmin.Drill
             '
             Me.GridColumn1.AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill
             Me.GridColumn1.DefaultNewRowCellValue = "0"
-            Me.GridColumn1.EditorType = GetType(LansarenDoubleInput)
+            Me.GridColumn1.EditorType = GetType(DevComponents.DotNetBar.SuperGrid.GridDoubleInputEditControl)
             resources.ApplyResources(Me.GridColumn1, "GridColumn1")
             Me.GridColumn1.MinimumWidth = 25
             Me.GridColumn1.Name = "FixedPivotCoordinate"
@@ -1094,7 +1094,7 @@ Namespace DBAdmin.Drill
             'GridColumn2
             '
             Me.GridColumn2.AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill
-            Me.GridColumn2.EditorType = GetType(LansarenDoubleInput)
+            Me.GridColumn2.EditorType = GetType(DevComponents.DotNetBar.SuperGrid.GridDoubleInputEditControl)
             resources.ApplyResources(Me.GridColumn2, "GridColumn2")
             Me.GridColumn2.MinimumWidth = 25
             Me.GridColumn2.Name = "FixedPivotNeutralRotationDistance"

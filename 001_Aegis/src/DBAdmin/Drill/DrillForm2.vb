@@ -103,6 +103,85 @@ Partial Public Class DrillForm2
     Private mSuperGridContextMenuBar As DevComponents.DotNetBar.ContextMenuBar
 #End Region
 
+    ''' <summary>
+    ''' Shows the drill rig for editing. Its fields write to the rig as they are validated; its
+    ''' conventions and diameters as they are changed.
+    ''' </summary>
+    Public Sub New(ByVal globalSettings As GlobalSettings, ByVal rig As DrillRig)
+        InitializeComponent()
+        _global = globalSettings
+        DrillRig = rig
+        m_DrillRig = rig
+        mDrillRig = rig
+        DisplayItem = rig
+        _displayBaseUnits = _global.ActiveProject.Metric
+
+        Dim lengthBoxes = {RigHeightTextbox, RigWidthTextbox, RigLengthTextBox, RigLeftWallOffsetTextbox, RigRightWallOffsetTextbox,
+                           RigPivotPointHeightTextbox, RigPivotPointDistanceUnitNumericDisplayTextbox, MaximumHoleLengthTextbox, MastLengthTextbox,
+                           MastWidthTextbox, MastPivotOffsetTextbox, MastRockDrillLengthTextbox, RodLengthTextbox, NeutralPivotOffsetDistanceTextbox}
+        itBaseOrTargetColl = New List(Of IBaseOrTargetUnit)
+        For Each box In lengthBoxes
+            ' A converter is taken only while the box shows base units.
+            box.DisplayBaseUnits = True
+            box.Units = New LengthConverter(Length.Unit.Meter, Length.Unit.Foot)
+            box.DisplayBaseUnits = _displayBaseUnits
+            itBaseOrTargetColl.Add(box)
+        Next
+        mBaseAndTargetUnits = itBaseOrTargetColl
+
+        mDataBindingController = New RecursiveDataBindingController(rig)
+        mDataBindingController.add(RigNameTextbox, "Text", NameOf(rig.Name))
+        mDataBindingController.add(RigManufacturerTextbox, "Text", NameOf(rig.Manufacturer))
+        mDataBindingController.add(CommentsTextbox, "Text", NameOf(rig.Comments))
+        mDataBindingController.add(RodCarouselCapacityTextbox, "IntegerValue", NameOf(rig.RodCarouselCapacity))
+        For Each field In {Tuple.Create(RigHeightTextbox, NameOf(rig.Height)), Tuple.Create(RigWidthTextbox, NameOf(rig.Width)),
+                           Tuple.Create(RigLengthTextBox, NameOf(rig.Length)), Tuple.Create(RigLeftWallOffsetTextbox, NameOf(rig.LeftWallOffset)),
+                           Tuple.Create(RigRightWallOffsetTextbox, NameOf(rig.RightWallOffset)), Tuple.Create(RigPivotPointHeightTextbox, NameOf(rig.PivotPointHeight)),
+                           Tuple.Create(RigPivotPointDistanceUnitNumericDisplayTextbox, NameOf(rig.PivotPlaneDistance)), Tuple.Create(MastLengthTextbox, NameOf(rig.MastLength)),
+                           Tuple.Create(MastWidthTextbox, NameOf(rig.MastWidth)), Tuple.Create(MastPivotOffsetTextbox, NameOf(rig.MastPivotOffset)),
+                           Tuple.Create(MastRockDrillLengthTextbox, NameOf(rig.MastRockDrillLength)), Tuple.Create(RodLengthTextbox, NameOf(rig.RodLength))}
+            mDataBindingController.add(field.Item1, "Value", field.Item2)
+        Next
+        For Each field In {Tuple.Create(RotationLeftAngleLimitTextbox, NameOf(rig.LeftRotationAngleLimit)), Tuple.Create(RotationRightAngleLimitTextbox, NameOf(rig.RightRotationAngleLimit)),
+                           Tuple.Create(DumpForwardLimitTextbox, NameOf(rig.DumpForwardLimit)), Tuple.Create(DumpBackwardLimitTextbox, NameOf(rig.DumpBackLimit))}
+            mDataBindingController.add(field.Item1, "Value", field.Item2)
+        Next
+        IDTextBox.IntegerValue = rig.DrillRigID
+        MaximumHoleLengthTextbox.Value = rig.MaximumHoleLength
+        ApplyRotationLimitsGroupbox.Checked = Not rig.IgnoreRotationLimit
+        DataBindings.Add(PI_DOCUMENTTABNAME, rig, NameOf(rig.Name), True, DataSourceUpdateMode.OnPropertyChanged)
+
+        InitializeGridControl()
+        q.EnumerableEx.Grid_Refill(BitDiameterGridControl, rig.AvailableHoleDiameters)
+        SortGridByDiameter()
+        LoadDumpConventionComboBox()
+        LoadRotationConventionComboBox()
+        LoadFixedPivot()
+
+        ' The mast pivot offset may not pass half the mast's width.
+        Dim offsetCheck As New qc With {.zhc = Me, .zhb = UUBase.Common.Math.Rounding.GetRoundingToNearestTenth()}
+        AddHandler MastPivotOffsetTextbox.Validating, AddressOf offsetCheck.zhd
+    End Sub
+
+    Private Sub SortGridByDiameter()
+        BitDiameterGridControl.ActualGridControl.PrimaryGrid.SetSort(BitDiameterGridControl.Columns(0))
+    End Sub
+
+    ''' <summary>
+    ''' The fixed pivots are shown converted by the form's unit system, so they are shown again.
+    ''' </summary>
+    Private Sub UpdateFormPropertiesForSystemUnit()
+        LoadFixedPivots()
+    End Sub
+
+    Private Sub AddToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AddToolStripMenuItem.Click
+        AddNewBitDiameter()
+    End Sub
+
+    Private Sub DeleteToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DeleteToolStripMenuItem.Click
+        RemovedSelectedBitDiameters()
+    End Sub
+
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)

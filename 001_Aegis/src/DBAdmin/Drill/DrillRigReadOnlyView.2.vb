@@ -15,6 +15,24 @@ Partial Public Class DrillRigReadOnlyView
 
     Private _enableConventionForProperties As Boolean
 
+    ''' <summary>The columns of the fixed pivots' grid, in the designer's order.</summary>
+    Private Enum PivotPointGridColumns
+        DistanceFromFrontAlongX
+        DistanceFromCenterAlongY
+        MaximumHoleCount
+    End Enum
+
+    ''' <summary>
+    ''' Shows the drill rig, read-only, with the button that adds it to the database.
+    ''' </summary>
+    Public Sub New(ByVal globalSettings As GlobalSettings, ByVal rig As DrillRig)
+        InitializeComponent()
+        _global = globalSettings
+        DrillRig = rig
+        DisplayBaseUnits = _global.ActiveProject.Metric
+        Setup()
+    End Sub
+
     ''' <summary>
     ''' This is the primary data object of this view.
     ''' </summary>
@@ -175,7 +193,7 @@ Partial Public Class DrillRigReadOnlyView
         drillRigGridControlBitDiameter.AdjustColumnWidth(DrillRigHoleDiameter.ColtNames.TimePerLength, columnWidth)
 
         ' Binds the rig's available hole diameters to the two columns added above.
-        Common.Extensions.AddCustomBindingColumn(Of DrillRigHoleDiameter)(Me.BitDiameterGridControl, Me.DrillRig.AvailableHoleDiameters)
+        q.EnumerableEx.Grid_Refill(Me.BitDiameterGridControl, Me.DrillRig.AvailableHoleDiameters)
 
     End Sub
 

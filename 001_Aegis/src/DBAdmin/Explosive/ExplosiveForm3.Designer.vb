@@ -426,7 +426,7 @@ Partial Class ExplosiveForm3
         Me.dui_cord_sensitivity.LeaveSpaceForPushButton = False
         Me.dui_cord_sensitivity.MinBaseValue = 0R
         Me.dui_cord_sensitivity.Name = "dui_cord_sensitivity"
-        Me.dui_cord_sensitivity.NumberOfSignificantDigits = 3
+        Me.dui_cord_sensitivity.DisplayedDigits = 3
         Me.dui_cord_sensitivity.PushButtonEnabled = True
         Me.dui_cord_sensitivity.PushButtonImage = Nothing
         Me.SuperTooltip1.SetSuperTooltip(Me.dui_cord_sensitivity, CType(resources.GetObject("dui_cord_sensitivity.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
@@ -443,7 +443,7 @@ Partial Class ExplosiveForm3
         Me.dui_detonator_sensitivity.LeaveSpaceForPushButton = False
         Me.dui_detonator_sensitivity.MinBaseValue = 0R
         Me.dui_detonator_sensitivity.Name = "dui_detonator_sensitivity"
-        Me.dui_detonator_sensitivity.NumberOfSignificantDigits = 3
+        Me.dui_detonator_sensitivity.DisplayedDigits = 3
         Me.dui_detonator_sensitivity.PushButtonEnabled = True
         Me.dui_detonator_sensitivity.PushButtonImage = Nothing
         Me.SuperTooltip1.SetSuperTooltip(Me.dui_detonator_sensitivity, CType(resources.GetObject("dui_detonator_sensitivity.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
@@ -460,7 +460,7 @@ Partial Class ExplosiveForm3
         Me.dui_primer_weight.LeaveSpaceForPushButton = False
         Me.dui_primer_weight.MinBaseValue = 0R
         Me.dui_primer_weight.Name = "dui_primer_weight"
-        Me.dui_primer_weight.NumberOfSignificantDigits = 3
+        Me.dui_primer_weight.DisplayedDigits = 3
         Me.dui_primer_weight.PushButtonEnabled = True
         Me.dui_primer_weight.PushButtonImage = Nothing
         Me.SuperTooltip1.SetSuperTooltip(Me.dui_primer_weight, CType(resources.GetObject("dui_primer_weight.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
@@ -564,7 +564,7 @@ Partial Class ExplosiveForm3
         Me.dui_rbs.LeaveSpaceForPushButton = False
         Me.dui_rbs.MinBaseValue = 0R
         Me.dui_rbs.Name = "dui_rbs"
-        Me.dui_rbs.NumberOfSignificantDigits = 3
+        Me.dui_rbs.DisplayedDigits = 3
         Me.dui_rbs.PushButtonEnabled = True
         Me.dui_rbs.PushButtonImage = Nothing
         Me.dui_rbs.ShowRequiredInputHighlight = True
@@ -582,7 +582,7 @@ Partial Class ExplosiveForm3
         Me.dui_rws.LeaveSpaceForPushButton = False
         Me.dui_rws.MinBaseValue = 0R
         Me.dui_rws.Name = "dui_rws"
-        Me.dui_rws.NumberOfSignificantDigits = 3
+        Me.dui_rws.DisplayedDigits = 3
         Me.dui_rws.PushButtonEnabled = True
         Me.dui_rws.PushButtonImage = Nothing
         Me.dui_rws.ShowRequiredInputHighlight = True
@@ -600,7 +600,7 @@ Partial Class ExplosiveForm3
         Me.dui_thermochemical_energy.LeaveSpaceForPushButton = False
         Me.dui_thermochemical_energy.MinBaseValue = 0R
         Me.dui_thermochemical_energy.Name = "dui_thermochemical_energy"
-        Me.dui_thermochemical_energy.NumberOfSignificantDigits = 3
+        Me.dui_thermochemical_energy.DisplayedDigits = 3
         Me.dui_thermochemical_energy.PushButtonEnabled = True
         Me.dui_thermochemical_energy.PushButtonImage = Nothing
         Me.dui_thermochemical_energy.ShowRequiredInputHighlight = True
@@ -618,7 +618,7 @@ Partial Class ExplosiveForm3
         Me.dui_sd.LeaveSpaceForPushButton = False
         Me.dui_sd.MinBaseValue = 0R
         Me.dui_sd.Name = "dui_sd"
-        Me.dui_sd.NumberOfSignificantDigits = 3
+        Me.dui_sd.DisplayedDigits = 3
         Me.dui_sd.PushButtonEnabled = True
         Me.dui_sd.PushButtonImage = Nothing
         Me.SuperTooltip1.SetSuperTooltip(Me.dui_sd, CType(resources.GetObject("dui_sd.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
@@ -635,7 +635,7 @@ Partial Class ExplosiveForm3
         Me.dui_density.LeaveSpaceForPushButton = False
         Me.dui_density.MinBaseValue = 0R
         Me.dui_density.Name = "dui_density"
-        Me.dui_density.NumberOfSignificantDigits = 3
+        Me.dui_density.DisplayedDigits = 3
         Me.dui_density.PushButtonEnabled = True
         Me.dui_density.PushButtonImage = Nothing
         Me.SuperTooltip1.SetSuperTooltip(Me.dui_density, CType(resources.GetObject("dui_density.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
@@ -848,7 +848,7 @@ Partial Class ExplosiveForm3
         Me.dui_temperature_hi.isNaNDisplayed = False
         Me.dui_temperature_hi.LeaveSpaceForPushButton = False
         Me.dui_temperature_hi.Name = "dui_temperature_hi"
-        Me.dui_temperature_hi.NumberOfSignificantDigits = 3
+        Me.dui_temperature_hi.DisplayedDigits = 3
         Me.dui_temperature_hi.PushButtonEnabled = True
         Me.dui_temperature_hi.PushButtonImage = Nothing
         Me.SuperTooltip1.SetSuperTooltip(Me.dui_temperature_hi, CType(resources.GetObject("dui_temperature_hi.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
@@ -888,7 +888,7 @@ Partial Class ExplosiveForm3
         Me.dui_temperature_low.isNaNDisplayed = False
         Me.dui_temperature_low.LeaveSpaceForPushButton = False
         Me.dui_temperature_low.Name = "dui_temperature_low"
-        Me.dui_temperature_low.NumberOfSignificantDigits = 3
+        Me.dui_temperature_low.DisplayedDigits = 3
         Me.dui_temperature_low.PushButtonEnabled = True
         Me.dui_temperature_low.PushButtonImage = Nothing
         Me.SuperTooltip1.SetSuperTooltip(Me.dui_temperature_low, CType(resources.GetObject("dui_temperature_low.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))

@@ -69,9 +69,9 @@ Partial Public Class ExplosiveForm3
             _display_base_units = value
             ConfigureUnitConverters()
             chartcontrol_breaker_statistics.DisplayBaseUnits = Me.DisplayBaseUnits
-            ' Raised under PropertyNameDisplayBaseUnits because the grid bindings name that
+            ' Raised under PI_DISPLAYBASEUNITS because the grid bindings name that
             ' property. The event name must match it for the grids to follow.
-            OnPropertyChanged(PropertyNameDisplayBaseUnits)
+            OnPropertyChanged(PI_DISPLAYBASEUNITS)
         End Set
     End Property
 
@@ -83,9 +83,9 @@ Partial Public Class ExplosiveForm3
         End Get
     End Property
 
-    Public Property DisplayItem As Object Implements IBaseOrTargetUnit.DisplayItem
+    Public Property DisplayItem As Object Implements ITabbedDocument.DisplayItem
 
-    Public Property GridControl As GridControl Implements IBaseOrTargetUnit.GridControl
+    Public Property GridControl As GridControl Implements ITabbedDocument.GridControl
 
 
     ''' <summary>
@@ -106,23 +106,23 @@ Partial Public Class ExplosiveForm3
             Temperature.Unit.degC, Temperature.Unit.degF, Me.DisplayBaseUnits, 0)
 
         ' Weight Properties
-        ControlExtensions.Initialize(dui_detonator_sensitivity, New WeightConverter(WeightUnit.g), WeightUnit.g, WeightUnit.oz, DisplayBaseUnits, 1)
-        ControlExtensions.Initialize(dui_primer_weight, New WeightConverter(WeightUnit.kg), WeightUnit.kg, WeightUnit.lb, DisplayBaseUnits, 3)
+        ControlExtensions.Initialize(dui_detonator_sensitivity, New WeightConverter(Weight.Unit.g), Weight.Unit.g, Weight.Unit.gr, DisplayBaseUnits, 1)
+        ControlExtensions.Initialize(dui_primer_weight, New WeightConverter(Weight.Unit.kg), Weight.Unit.kg, Weight.Unit.lb, DisplayBaseUnits, 3)
 
         ' Explosive Properties
-        ControlExtensions.Initialize(dui_thermochemical_energy, New WeightEnergyConverter(WeightEnergyUnit.MJ_to_kg), WeightEnergyUnit.MJ_to_kg, WeightEnergyUnit.kJ_to_kg)
+        ControlExtensions.Initialize(dui_thermochemical_energy, New WeightEnergyConverter(WeightEnergy.Unit.MJ_to_kg), WeightEnergy.Unit.MJ_to_kg, WeightEnergy.Unit.J_g)
         dui_thermochemical_energy.Endorse = AddressOf ExplosiveValidationObject.ThermoChemicalEnergy_ErrorWhen_Invalid
 
-        ControlExtensions.Initialize(dui_density, New DensityConverter(DensityUnit.g_per_cc), DensityUnit.g_per_cc, DensityUnit.kg_per_m3, DisplayBaseUnits, 3)
+        ControlExtensions.Initialize(dui_density, New DensityConverter(Density.Unit.g_cc), Density.Unit.g_cc, Density.Unit.Kg_m3, DisplayBaseUnits, 3)
         dui_density.Endorse = AddressOf ExplosiveValidationObject.Density_ErrorWhen_Invalid
 
-        ControlExtensions.Initialize(dui_cord_sensitivity, New LinearMassDensityConverter(LinearMassDensityUnit.g_per_m), LinearMassDensityUnit.g_per_m, LinearMassDensityUnit.kg_per_m, DisplayBaseUnits, 1)
+        ControlExtensions.Initialize(dui_cord_sensitivity, New LinearMassDensityConverter(LinearMassDensity.Unit.g_per_m), LinearMassDensity.Unit.g_per_m, LinearMassDensity.Unit.kg_m, DisplayBaseUnits, 1)
 
         ControlExtensions.Initialize({dui_rws, dui_rbs}, New PercentConverter(Percent.Unit.Percent), Percent.Unit.NoUnit, Percent.Unit.Fraction)
         dui_rws.Endorse = AddressOf ExplosiveValidationObject.WeightStrength_ErrorWhen_Invalid
         dui_rbs.Endorse = AddressOf ExplosiveValidationObject.BulkStrength_ErrorWhen_Invalid
 
-        ControlExtensions.Initialize(dui_sd, New SpecificVolumeConverter(SpecificVolumeUnit.cc_per_g), SpecificVolumeUnit.cc_per_g, SpecificVolumeUnit.m3_per_kg, DisplayBaseUnits, 3)
+        ControlExtensions.Initialize(dui_sd, New SpecificVolumeConverter(SpecificVolume.Unit.cc_per_g), SpecificVolume.Unit.cc_per_g, SpecificVolume.Unit.m3_kg, DisplayBaseUnits, 3)
 
     End Sub
 
@@ -135,7 +135,7 @@ Partial Public Class ExplosiveForm3
         Me.DataBindings.Add(New Binding(PI_DOCUMENTTABNAME, Controller.Explosive, DB.FieldName, True, DataSourceUpdateMode.OnPropertyChanged))
         ' The project's base-units setting drives DisplayBaseUnits, whose setter reconfigures the
         ' converters and the chart.
-        Me.DataBindings.Add(New Binding(PropertyNameDisplayBaseUnits, _global.ActiveProject, ProjectConstants.PropertyIDisplayBaseUnits, True, DataSourceUpdateMode.OnPropertyChanged))
+        Me.DataBindings.Add(New Binding(PI_DISPLAYBASEUNITS, _global.ActiveProject, Project.METRIC_PROPERTY_IDENTIFIER, True, DataSourceUpdateMode.OnPropertyChanged))
         If Controller.Explosive IsNot Nothing Then colorpicker_explosive.SelectedColor = Controller.Explosive.Color
 
         ' Primer Settings
@@ -225,9 +225,9 @@ Partial Public Class ExplosiveForm3
         End If
 
         grid_diameters.DataBindings.Clear()
-        grid_diameters.DataBindings.Add(New Binding(PropertyNameDisplayBaseUnits, Me, PropertyNameDisplayBaseUnits, True, DataSourceUpdateMode.OnPropertyChanged))
+        grid_diameters.DataBindings.Add(New Binding(PI_DISPLAYBASEUNITS, Me, PI_DISPLAYBASEUNITS, True, DataSourceUpdateMode.OnPropertyChanged))
         grid_parameters.DataBindings.Clear()
-        grid_parameters.DataBindings.Add(New Binding(PropertyNameDisplayBaseUnits, Me, PropertyNameDisplayBaseUnits, True, DataSourceUpdateMode.OnPropertyChanged))
+        grid_parameters.DataBindings.Add(New Binding(PI_DISPLAYBASEUNITS, Me, PI_DISPLAYBASEUNITS, True, DataSourceUpdateMode.OnPropertyChanged))
     End Sub
 
     Private Sub LoadDiameters()
@@ -445,6 +445,20 @@ Partial Public Class ExplosiveForm3
         ' Set after InitializeComponent, which assigns its own LicenseKey, so this value replaces
         ' it.
         SuperTooltip1.LicenseKey = LicensingConstants.UU_TOOLTIP.Key
+    End Sub
+
+    ''' <summary>
+    ''' Shows the explosive for editing, or read-only with only the close button.
+    ''' </summary>
+    Public Sub New(ByVal globalSettings As GlobalSettings, ByVal item As UUBase.Common.Core.Explosive, ByVal suppliers As UUBase.Data.Core.PersistableRepository(Of UUBase.Common.Core.Supplier), ByVal isReadOnly As Boolean, ByVal associateToolTips As Boolean)
+        Me.New()
+        _global = globalSettings
+        _read_only = isReadOnly
+        Controller.Explosive = item
+        DisplayItem = item
+        ConfigureBindings()
+        ConfigureGridForAdapter()
+        If isReadOnly Then ThemeTheControl(Me)
     End Sub
 
     Private Sub Controller_CalculationsUpdated(e As Object, sender As EventArgs)

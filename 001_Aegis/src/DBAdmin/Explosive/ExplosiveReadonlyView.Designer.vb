@@ -144,9 +144,9 @@ Partial Class ExplosiveReadonlyView
         'btn_save_to_db
         '
         Me.btn_save_to_db.BeginGroup = True
-        Me.btn_save_to_db.Image = Global.Aegis.My.Resources.Images.Icons.explosive_add_16x16
+        Me.btn_save_to_db.Image = Global.Aegis.My.Resources.Resources.explosive_add_16x16
         Me.btn_save_to_db.Name = "btn_save_to_db"
-        Me.SuperTooltip1.SetSuperTooltip(Me.btn_save_to_db, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("btn_save_to_db.SuperTooltip"), resources.GetString("btn_save_to_db.SuperTooltip1"), resources.GetString("btn_save_to_db.SuperTooltip2"), Global.Aegis.My.Resources.Images.Icons.explosive_database_add_48x48, CType(resources.GetObject("btn_save_to_db.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("btn_save_to_db.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.btn_save_to_db, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("btn_save_to_db.SuperTooltip"), resources.GetString("btn_save_to_db.SuperTooltip1"), resources.GetString("btn_save_to_db.SuperTooltip2"), Global.Aegis.My.Resources.Resources.explosive_database_add_48x48, CType(resources.GetObject("btn_save_to_db.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("btn_save_to_db.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'btn_help
         '

@@ -5,6 +5,15 @@ Imports Aegis.TopicIds
 Namespace DBAdmin.Explosive
 Public Class ExplosiveReadonlyView
 
+    ''' <summary>
+    ''' Shows the explosive, read-only, with the button that adds it to the database.
+    ''' </summary>
+    Public Sub New(ByVal globalSettings As GlobalSettings, ByVal item As UUBase.Common.Core.Explosive)
+        InitializeComponent()
+        _global = globalSettings
+        SelectedExplosiveView1.SelectedExplosive = item
+    End Sub
+
 #Region "Properties"
     Public ReadOnly Property Explosive As UUBase.Common.Core.Explosive
         Get
@@ -23,17 +32,17 @@ Public Class ExplosiveReadonlyView
 
         ' The count is read back from the controller rather than kept here, so the form and the
         ' view share one value.
-        Me.ChangeNumberOfDecimals(SelectedExplosiveView1.Controller.NumDecimalDigits)
+        ChangeNumberOfDecimals(Me, SelectedExplosiveView1.Controller.NumDecimalDigits)
     End Sub
 
     Private Sub btn_decrease_digits_Click(sender As Object, e As EventArgs) Handles btn_decrease_digits.Click
         SelectedExplosiveView1.Controller.DecreaseDecimalDigits()
 
-        Me.ChangeNumberOfDecimals(SelectedExplosiveView1.Controller.NumDecimalDigits)
+        ChangeNumberOfDecimals(Me, SelectedExplosiveView1.Controller.NumDecimalDigits)
     End Sub
 
     Private Sub btn_options_ShowTrailingZerosCheckedChanged(sender As Object, e As EventArgs) Handles btn_options.ShowTrailingZerosCheckedChanged
-        Me.ShowTrailingZeros(btn_options.ShowTrailingZeroesChecked)
+        ShowTrailingZeros(Me, btn_options.ShowTrailingZeroesChecked)
     End Sub
 
     Private Sub btn_ok_Click(sender As Object, e As EventArgs) Handles btn_ok.Click
@@ -45,12 +54,12 @@ Public Class ExplosiveReadonlyView
     Private Sub OnCopyToExcelClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_copy.Click, btn_copy.CopyExcelClick
         ' Character 9 is a tab, so both the plain copy click and the Excel entry produce
         ' tab-separated text.
-        Dim tsv As String = SelectedExplosiveView1.CompileDataToDelimitedFormat(Convert.ToChar(9), False)
+        Dim tsv = SelectedExplosiveView1.CompileDataToDelimitedFormat(Convert.ToChar(9), False)
         tsv.CopyDataToClipboard()
     End Sub
 
     Private Sub btn_copy_CopyCSVClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_copy.CopyCSVClick
-        Dim csv As String = SelectedExplosiveView1.CompileDataToDelimitedFormat(";"c, False)
+        Dim csv = SelectedExplosiveView1.CompileDataToDelimitedFormat(";"c, False)
         csv.CopyDataToClipboard()
     End Sub
 
@@ -76,7 +85,7 @@ btn_options.ImperialUnitsClick, btn_options.ProjectUnitsClick, btn_options.Contr
         SelectedExplosiveView1.Units = btn_options.Units
 
         ' Per-value unit selectors are shown only for control-specific units.
-        Me.ShowUnitSelectors(btn_options.Units = UUBase.Common.Enumerations.UnitEnumerations.DisplayUnitType.Control_Specific)
+        ShowUnitSelectors(Me, btn_options.Units = UUBase.Common.Enumerations.UnitEnumerations.DisplayUnitType.Control_Specific)
     End Sub
 #End Region
 End Class

@@ -16,14 +16,14 @@ Partial Public Class AngularConvention
             _userEditable = value
             ' Every assignment re-applies the editable state to the text boxes, even if the value
             ' has not changed.
-            ToggleTextBoxes(_userEditable)
+            SetControlsEnabled(_userEditable)
         End Set
     End Property
 
     Private _userEditable As Boolean
 
 
-    Private Sub AngularConvention_Load(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub AngularConvention_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         NameTextbox.Focus()
     End Sub
 
@@ -31,7 +31,7 @@ Partial Public Class AngularConvention
         Me.DialogResult = DialogResult.OK
         ' Copy the edited fields into CurrentAngularConvention before closing. Cancel skips this
         ' step, which is the only difference between the two buttons.
-        UpdateReferencedAngularConverter()
+        SaveControlsData()
         Me.Close()
     End Sub
 
@@ -41,7 +41,7 @@ Partial Public Class AngularConvention
     End Sub
 
 
-    Private Sub importButton_Click(sender As Object, e As EventArgs)
+    Private Sub importButton_Click(sender As Object, e As EventArgs) Handles ImportButton.Click
 
         ' The resource string is a format pattern. The converter file extension fills its
         ' placeholder to build the dialog's file filter.
@@ -64,7 +64,7 @@ Partial Public Class AngularConvention
 
                 ' Refresh the fields while still inside the Using block so they match the newly
                 ' read convention.
-                PopulateTextBoxes()
+                FillControlsData()
 
             End Using
 

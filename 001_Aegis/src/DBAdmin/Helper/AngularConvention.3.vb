@@ -133,7 +133,7 @@ Partial Public Class AngularConvention
         ShowPrintPreview()
     End Sub
 
-    Private Sub ScreenCapture_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ScreenCapture_Click(sender As System.Object, e As System.EventArgs) Handles ButtonCopyClipboard.Click
         CopyScreenCaptureToClipboard()
     End Sub
 
@@ -162,7 +162,7 @@ Partial Public Class AngularConvention
         ImportButton.Enabled = state
     End Sub
 
-    Private Sub AngularConvention_HelpButtonClicked(sender As System.Object, e As System.ComponentModel.CancelEventArgs)
+    Private Sub AngularConvention_HelpButtonClicked(sender As System.Object, e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
         Dim notation As ConventionNotation = aakq
 
         ' Any value other than the two defined notations opens the general help instead of a

@@ -47,6 +47,22 @@ Namespace DBAdmin.Helper
         Friend WithEvents Label2 As System.Windows.Forms.Label
         Friend WithEvents abortButton As DevComponents.DotNetBar.ButtonX
         Friend WithEvents okButton As DevComponents.DotNetBar.ButtonX
+        Friend WithEvents NumericTextBox18 As CalteNor.Common.BindingComponents.NumericTextBox
+        Friend WithEvents StromaTextbox35 As CalteNor.Common.BindingComponents.StromaTextbox
+
+        ''' <summary>
+        ''' Shows a rotation or dump convention (the caller passes a copy) for editing; OK takes
+        ''' the edited fields into CurrentAngularConvention.
+        ''' </summary>
+        Public Sub New(ByVal globalSettings As GlobalSettings, ByVal angularConverter As UUBase.Common.Classes.AngularConverter, ByVal conventionNotation As ConventionNotation)
+            InitializeComponent()
+            _global = globalSettings
+            CurrentAngularConvention = angularConverter
+            converter = angularConverter
+            notation = conventionNotation
+            aakq = conventionNotation
+            FillControlsData()
+        End Sub
 
         ''' <summary>
         ''' Unlike the controls above, these fields are not WithEvents, so no Handles clause can

@@ -83,6 +83,20 @@ Public Class MineForm4
 
 #End Region
 
+    Public Sub New(ByVal globalSettings As GlobalSettings, ByVal item As UUBase.Common.Core.Mine)
+        InitializeComponent()
+        _global = globalSettings
+        Mine = item
+        DisplayItem = item
+        SetupMineLocationGrid()
+        SetupMineContactGrid()
+        q.EnumerableEx.Grid_Refill(MineLocationGrid, item.Locations)
+        q.EnumerableEx.Grid_Refill(MineContactGrid, item.Contacts)
+        MineNameTextbox.DataBindings.Add(New Binding("Text", item, NameOf(item.Name), True, DataSourceUpdateMode.OnPropertyChanged))
+        MineIDTextBox.DataBindings.Add(New Binding(NameOf(MineIDTextBox.IntegerValue), item, NameOf(item.MineID)))
+        DataBindings.Add(New Binding(PI_DOCUMENTTABNAME, item, NameOf(item.Name), True, DataSourceUpdateMode.OnPropertyChanged))
+    End Sub
+
     ''' <summary>
     ''' Six columns at 100 each give 600 in all. Every column is added with the same header and text
     ''' alignment.
@@ -94,18 +108,18 @@ Public Class MineForm4
         hc = StringAlignment.Center
         tc = StringAlignment.Near
         With MineLocationGrid
-            .AddBindingColumn(My.Resources.UI_Strings.str_ID1, "Id", True, False, hc, tc)
-            .AdjustColumnWidth("Id", dw)
+            .AddBindingColumn(My.Resources.UI_Strings.str_ID1, "Name", True, False, hc, tc)
+            .AdjustColumnWidth("Name", dw)
             .AddBindingColumn(My.Resources.UI_Strings.str_Division, "Division", True, False, hc, tc)
             .AdjustColumnWidth("Division", dw)
-            .AddBindingColumn(My.Resources.UI_Strings.str_Level, "Level", True, False, hc, tc)
-            .AdjustColumnWidth("Level", dw)
-            .AddBindingColumn(My.Resources.UI_Strings.str_Orebody, "Orebody", True, False, hc, tc)
-            .AdjustColumnWidth("Orebody", dw)
+            .AddBindingColumn(My.Resources.UI_Strings.str_Level, "MineLevel", True, False, hc, tc)
+            .AdjustColumnWidth("MineLevel", dw)
+            .AddBindingColumn(My.Resources.UI_Strings.str_Orebody, "OreBody", True, False, hc, tc)
+            .AdjustColumnWidth("OreBody", dw)
             .AddBindingColumn(My.Resources.UI_Strings.str_Stope, "Stope", True, False, hc, tc)
             .AdjustColumnWidth("Stope", dw)
-            .AddBindingColumn(My.Resources.UI_Strings.str_Workplace, "Workplace", True, False, hc, tc)
-            .AdjustColumnWidth("Workplace", dw)
+            .AddBindingColumn(My.Resources.UI_Strings.str_Workplace, "WorkPlace", True, False, hc, tc)
+            .AdjustColumnWidth("WorkPlace", dw)
         End With
     End Sub
 
@@ -122,8 +136,8 @@ Public Class MineForm4
         With MineContactGrid
             .AddBindingColumn(My.Resources.UI_Strings.str_Title, "Title", True, False, hc, tc)
             .AdjustColumnWidth("Title", dw1)
-            .AddBindingColumn(My.Resources.UI_Strings.str_Name1, "Id", True, False, hc, tc)
-            .AdjustColumnWidth("Id", dw2)
+            .AddBindingColumn(My.Resources.UI_Strings.str_Name1, "Name", True, False, hc, tc)
+            .AdjustColumnWidth("Name", dw2)
             .AddBindingColumn(My.Resources.UI_Strings.str_Phone, "Phone", True, False, hc, tc)
             .AdjustColumnWidth("Phone", dw2)
             .AddBindingColumn(My.Resources.UI_Strings.str_Mobile, "Mobile", True, False, hc, tc)
@@ -147,7 +161,7 @@ Public Class MineForm4
         ' Appends a blank location, then refreshes the grid from Mine.Locations so the new row
         ' appears.
         Mine.Locations.Add(New UUBase.Common.Core.MineLocation)
-        q.qa.RefreshGridDatasource(Of UUBase.Common.Core.MineLocation)(MineLocationGrid, Mine.Locations)
+        q.EnumerableEx.Grid_Refill(MineLocationGrid, Mine.Locations)
     End Sub
 
     Private Sub LMS_DeleteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LMS_DeleteToolStripMenuItem.Click
@@ -160,7 +174,7 @@ Public Class MineForm4
             Mine.Locations.Remove(mineLocation)
         Next
 
-        q.qa.RefreshGridDatasource(Of UUBase.Common.Core.MineLocation)(MineLocationGrid, Mine.Locations)
+        q.EnumerableEx.Grid_Refill(MineLocationGrid, Mine.Locations)
     End Sub
 
     Private Sub ContactContextMenuStrip_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContactContextMenuStrip.Opening
@@ -174,7 +188,7 @@ Public Class MineForm4
     Private Sub CMS_AddToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CMS_AddToolStripMenuItem.Click
         ' Appends a blank contact, then refreshes the grid from Mine.Contacts.
         Mine.Contacts.Add(New UUBase.Common.Core.MineContact)
-        q.qa.RefreshGridDatasource(Of UUBase.Common.Core.MineContact)(MineContactGrid, Mine.Contacts)
+        q.EnumerableEx.Grid_Refill(MineContactGrid, Mine.Contacts)
     End Sub
 
     Private Sub CMS_DeleteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CMS_DeleteToolStripMenuItem.Click
@@ -187,15 +201,15 @@ Public Class MineForm4
             Mine.Contacts.Remove(mineContact)
         Next
 
-        q.qa.RefreshGridDatasource(Of UUBase.Common.Core.MineContact)(MineContactGrid, Mine.Contacts)
+        q.EnumerableEx.Grid_Refill(MineContactGrid, Mine.Contacts)
     End Sub
 
-    Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
         DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
 
-    Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
         DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub

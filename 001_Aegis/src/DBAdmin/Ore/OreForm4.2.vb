@@ -19,8 +19,6 @@ Namespace DBAdmin.Ore
 Partial Public Class OreForm4 : Inherits ChildFormSuperClass : Implements ITabbedDocument : Implements INotifyPropertyChanged : Implements UUBase.Common.Math.Units.IBaseOrTargetUnit
 
 
-    Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
-
     Protected Sub OnPropertyChanged(propertyName As String)
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyName))
     End Sub
@@ -37,12 +35,12 @@ Partial Public Class OreForm4 : Inherits ChildFormSuperClass : Implements ITabbe
         ' because Windows Forms throws if two bindings target the same control property.
         DataBindings.Clear()
         ' Setup Standard name bindings
-        DataBindings.Add(New Binding(P_Rock_NAME, Controller.Rock, P_UUBASE_BASEOBJECT_NAME, True, DataSourceUpdateMode.OnPropertyChanged))
+        DataBindings.Add(New Binding(P_Rock_NAME, Controller.Rock, NameOf(Rock.Name), True, DataSourceUpdateMode.OnPropertyChanged))
         DataBindings.Add(New Binding(P_UUBase_Project_Active_Project_Name, _global.ActiveProject, P_PROJECT_NAME, True, DataSourceUpdateMode.OnPropertyChanged))
         TypeTextBox.DataBindings.Clear()
         TypeTextBox.DataBindings.Add(New Binding(P_UUBASE_BASEOBJECT_NAME, Controller.Rock, P_Rock_Rock_Type, True, DataSourceUpdateMode.OnPropertyChanged))
         txt_comments.DataBindings.Clear()
-        txt_comments.DataBindings.Add(New Binding(P_DocumentedObject_Comments, Controller.Rock, P_DocumentedObject_Comments, True, DataSourceUpdateMode.OnPropertyChanged))
+        txt_comments.DataBindings.Add(New Binding(EnhancedRichTextbox.PI_RICH_TEXT, Controller.Rock, P_DocumentedObject_Comments, True, DataSourceUpdateMode.OnPropertyChanged))
         DataSourceTextBox.DataBindings.Clear()
         DataSourceTextBox.DataBindings.Add(New Binding(P_UUBASE_BASEOBJECT_NAME, Controller.Rock, P_DocumentedObject_DataSource, True, DataSourceUpdateMode.OnPropertyChanged))
         AliasTextBox.DataBindings.Clear()
@@ -144,12 +142,12 @@ Partial Public Class OreForm4 : Inherits ChildFormSuperClass : Implements ITabbe
         ' Binds the rock object and the ore to the grid
         grid_name_and_id.BindRock(Controller.Rock)
         ' These fields keep fixed precision, independent of the controller's decimal count.
-        dui_poisson_ratio.NumberOfSignificantDigits = 3
-        dui_block_size_variance.NumberOfSignificantDigits = 1
-        dui_facture_index.NumberOfSignificantDigits = 2
-        dui_rmr.NumberOfSignificantDigits = 1
-        dui_jrc.NumberOfSignificantDigits = 1
-        dui_rqd.NumberOfSignificantDigits = 1
+        dui_poisson_ratio.DisplayedDigits = 3
+        dui_block_size_variance.DisplayedDigits = 1
+        dui_facture_index.DisplayedDigits = 2
+        dui_rmr.DisplayedDigits = 1
+        dui_jrc.DisplayedDigits = 1
+        dui_rqd.DisplayedDigits = 1
         ' JRC, RMR and RQD take their own validators, so input outside their allowed values is
         ' rejected at the control.
         dui_jrc.Endorse = AddressOf RockValidationObject.JRC_Specific
@@ -159,6 +157,20 @@ Partial Public Class OreForm4 : Inherits ChildFormSuperClass : Implements ITabbe
         Controller.UpdateCalculations()
 
         If _associateToolTips Then AssociateToolTips(Me)
+    End Sub
+
+    ''' <summary>
+    ''' Shows each unit input's push-button help as its tooltip, in the container and the
+    ''' containers within it.
+    ''' </summary>
+    Private Sub AssociateToolTips(parent As Control)
+        For Each ctrl As Control In parent.Controls
+            Dim input = TryCast(ctrl, DoubleUnitInput3)
+            If input IsNot Nothing AndAlso Not String.IsNullOrEmpty(input.PushButtonTooltip) Then
+                SuperTooltip1.SetSuperTooltip(input, New SuperTooltipInfo(String.Empty, String.Empty, input.PushButtonTooltip, Nothing, Nothing, eTooltipColor.Default))
+            End If
+            AssociateToolTips(ctrl)
+        Next
     End Sub
 
     Private Sub OreForm4_Help(ByVal sender As System.Object, ByVal e As System.EventArgs)

@@ -142,6 +142,7 @@ Partial Public Class OreForm4
         End If
         Using dlg = New Aegis.DBAdmin.Calculators.WaveRockCalculatorForm(_global, Me.Controller.Rock.Clone)
             dlg.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+            If dlg.ShowDialog(Me) = DialogResult.OK Then Controller.UpdateRockValues(Controller.Rock, dlg.Rock)
         End Using
     End Sub
 

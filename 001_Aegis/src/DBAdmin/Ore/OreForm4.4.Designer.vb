@@ -37,7 +37,5 @@ Partial Class OreForm4
     Friend WithEvents txt_comments As CalteNor.EnhancedRichTextbox
     Friend WithEvents LabelX1 As DevComponents.DotNetBar.LabelX
     Friend WithEvents dui_crack_velocity As CalteNor.DoubleUnitInput3
-
-    Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
 End Class
 End Namespace

@@ -877,7 +877,7 @@ Namespace DBAdmin.Ore
             'PictureBox4
             '
             resources.ApplyResources(Me.PictureBox4, "PictureBox4")
-            Me.PictureBox4.Image = Global.Aegis.My.Resources.ImageResources.error_red_48x48
+            Me.PictureBox4.Image = Global.Aegis.My.Resources.Resources.error_red_48x48
             Me.PictureBox4.Name = "PictureBox4"
             Me.SuperTooltip1.SetSuperTooltip(Me.PictureBox4, CType(resources.GetObject("PictureBox4.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
             Me.PictureBox4.TabStop = False
@@ -949,7 +949,7 @@ Namespace DBAdmin.Ore
             'PictureBox7
             '
             resources.ApplyResources(Me.PictureBox7, "PictureBox7")
-            Me.PictureBox7.Image = Global.Aegis.My.Resources.ImageResources.lab_beaker_48x48
+            Me.PictureBox7.Image = Global.Aegis.My.Resources.Resources.lab_beaker_48x48
             Me.PictureBox7.Name = "PictureBox7"
             Me.SuperTooltip1.SetSuperTooltip(Me.PictureBox7, CType(resources.GetObject("PictureBox7.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
             Me.PictureBox7.TabStop = False
@@ -996,7 +996,7 @@ Namespace DBAdmin.Ore
             'ButtonItem1
             '
             resources.ApplyResources(Me.ButtonItem1, "ButtonItem1")
-            Me.ButtonItem1.Image = Global.Aegis.My.Resources.ImageResources.calc_loglog_32x32
+            Me.ButtonItem1.Image = Global.Aegis.My.Resources.Resources.calc_loglog_32x32
             Me.ButtonItem1.Name = "ButtonItem1"
             Me.ButtonItem1.SubItemsExpandWidth = 14
             Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItem1, CType(resources.GetObject("ButtonItem1.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
@@ -1010,9 +1010,9 @@ Namespace DBAdmin.Ore
             '
             resources.ApplyResources(Me.btn_modulus_calc, "btn_modulus_calc")
             Me.btn_modulus_calc.BeginGroup = True
-            Me.btn_modulus_calc.Image = Global.Aegis.My.Resources.ImageResources.calculator_16x16
+            Me.btn_modulus_calc.Image = Global.Aegis.My.Resources.Resources.calculator_16x16
             Me.btn_modulus_calc.Name = "btn_modulus_calc"
-            Me.SuperTooltip1.SetSuperTooltip(Me.btn_modulus_calc, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("btn_modulus_calc.SuperTooltip"), resources.GetString("btn_modulus_calc.SuperTooltip1"), resources.GetString("btn_modulus_calc.SuperTooltip2"), Global.Aegis.My.Resources.ImageResources.calculator_32x32, CType(resources.GetObject("btn_modulus_calc.SuperTooltip3"), System.Drawing.Image), CType(CType(resources.GetObject("btn_modulus_calc.SuperTooltip4"), Integer), DevComponents.DotNetBar.eTooltipColor)))
+            Me.SuperTooltip1.SetSuperTooltip(Me.btn_modulus_calc, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("btn_modulus_calc.SuperTooltip"), resources.GetString("btn_modulus_calc.SuperTooltip1"), resources.GetString("btn_modulus_calc.SuperTooltip2"), Global.Aegis.My.Resources.Resources.calculator_32x32, CType(resources.GetObject("btn_modulus_calc.SuperTooltip3"), System.Drawing.Image), CType(CType(resources.GetObject("btn_modulus_calc.SuperTooltip4"), Integer), DevComponents.DotNetBar.eTooltipColor)))
             Me.btn_modulus_calc.Visible = False
             '
             'btn_increase_digits
@@ -1258,7 +1258,7 @@ Namespace DBAdmin.Ore
             Me.dui_its.isNaNDisplayed = False
             Me.dui_its.isZeroDisplayed = False
             Me.dui_its.Name = "dui_its"
-            Me.dui_its.NumberOfSignificantDigits = 0
+            Me.dui_its.DisplayedDigits = 0
             Me.dui_its.PushButtonEnabled = True
             Me.dui_its.PushButtonImage = CType(resources.GetObject("dui_its.PushButtonImage"), System.Drawing.Image)
             Me.SuperTooltip1.SetSuperTooltip(Me.dui_its, CType(resources.GetObject("dui_its.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
@@ -1274,7 +1274,7 @@ Namespace DBAdmin.Ore
             Me.dui_ics.isNaNDisplayed = False
             Me.dui_ics.isZeroDisplayed = False
             Me.dui_ics.Name = "dui_ics"
-            Me.dui_ics.NumberOfSignificantDigits = 0
+            Me.dui_ics.DisplayedDigits = 0
             Me.dui_ics.PushButtonEnabled = True
             Me.dui_ics.PushButtonImage = CType(resources.GetObject("dui_ics.PushButtonImage"), System.Drawing.Image)
             Me.SuperTooltip1.SetSuperTooltip(Me.dui_ics, CType(resources.GetObject("dui_ics.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
@@ -1290,9 +1290,9 @@ Namespace DBAdmin.Ore
             Me.dui_sts.isNaNDisplayed = False
             Me.dui_sts.isZeroDisplayed = False
             Me.dui_sts.Name = "dui_sts"
-            Me.dui_sts.NumberOfSignificantDigits = 0
+            Me.dui_sts.DisplayedDigits = 0
             Me.dui_sts.PushButtonEnabled = True
-            Me.dui_sts.PushButtonImage = Global.Aegis.My.Resources.ImageResources.edit_input_box_16x16
+            Me.dui_sts.PushButtonImage = Global.Aegis.My.Resources.Resources.edit_input_box_16x16
             Me.SuperTooltip1.SetSuperTooltip(Me.dui_sts, CType(resources.GetObject("dui_sts.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
             Me.dui_sts.WidthOfUnitSelector = 54
             '
@@ -1305,7 +1305,7 @@ Namespace DBAdmin.Ore
             Me.dui_dts.isNaNDisplayed = False
             Me.dui_dts.isZeroDisplayed = False
             Me.dui_dts.Name = "dui_dts"
-            Me.dui_dts.NumberOfSignificantDigits = 0
+            Me.dui_dts.DisplayedDigits = 0
             Me.dui_dts.PushButtonEnabled = True
             Me.dui_dts.PushButtonImage = CType(resources.GetObject("dui_dts.PushButtonImage"), System.Drawing.Image)
             Me.SuperTooltip1.SetSuperTooltip(Me.dui_dts, CType(resources.GetObject("dui_dts.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
@@ -1321,7 +1321,7 @@ Namespace DBAdmin.Ore
             Me.dui_dcs.isNaNDisplayed = False
             Me.dui_dcs.isZeroDisplayed = False
             Me.dui_dcs.Name = "dui_dcs"
-            Me.dui_dcs.NumberOfSignificantDigits = 0
+            Me.dui_dcs.DisplayedDigits = 0
             Me.dui_dcs.PushButtonEnabled = True
             Me.dui_dcs.PushButtonImage = CType(resources.GetObject("dui_dcs.PushButtonImage"), System.Drawing.Image)
             Me.SuperTooltip1.SetSuperTooltip(Me.dui_dcs, CType(resources.GetObject("dui_dcs.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
@@ -1337,9 +1337,9 @@ Namespace DBAdmin.Ore
             Me.dui_scs.isNaNDisplayed = False
             Me.dui_scs.isZeroDisplayed = False
             Me.dui_scs.Name = "dui_scs"
-            Me.dui_scs.NumberOfSignificantDigits = 0
+            Me.dui_scs.DisplayedDigits = 0
             Me.dui_scs.PushButtonEnabled = True
-            Me.dui_scs.PushButtonImage = Global.Aegis.My.Resources.ImageResources.edit_input_box_16x16
+            Me.dui_scs.PushButtonImage = Global.Aegis.My.Resources.Resources.edit_input_box_16x16
             Me.SuperTooltip1.SetSuperTooltip(Me.dui_scs, CType(resources.GetObject("dui_scs.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
             Me.dui_scs.TabStop = False
             Me.dui_scs.WidthOfUnitSelector = 54
@@ -1445,7 +1445,7 @@ Namespace DBAdmin.Ore
             Me.dui_density.isNaNDisplayed = False
             Me.dui_density.isZeroDisplayed = False
             Me.dui_density.Name = "dui_density"
-            Me.dui_density.NumberOfSignificantDigits = 0
+            Me.dui_density.DisplayedDigits = 0
             Me.dui_density.PushButtonEnabled = True
             Me.dui_density.PushButtonTooltip = Global.Aegis.My.Resources.ImageResources.rock_masss_density_script3
             Me.dui_density.ShowPushButton = True
@@ -1462,7 +1462,7 @@ Namespace DBAdmin.Ore
             Me.dui_jrc.isZeroDisplayed = False
             Me.dui_jrc.MinBaseValue = 0.0R
             Me.dui_jrc.Name = "dui_jrc"
-            Me.dui_jrc.NumberOfSignificantDigits = 0
+            Me.dui_jrc.DisplayedDigits = 0
             Me.dui_jrc.PushButtonEnabled = True
             Me.dui_jrc.PushButtonImage = CType(resources.GetObject("dui_jrc.PushButtonImage"), System.Drawing.Image)
             Me.dui_jrc.PushButtonTooltip = Global.Aegis.My.Resources.ImageResources.geology_jrc_table_ex1
@@ -1479,7 +1479,7 @@ Namespace DBAdmin.Ore
             Me.dui_rqd.isZeroDisplayed = False
             Me.dui_rqd.MinBaseValue = 0.0R
             Me.dui_rqd.Name = "dui_rqd"
-            Me.dui_rqd.NumberOfSignificantDigits = 0
+            Me.dui_rqd.DisplayedDigits = 0
             Me.dui_rqd.PushButtonEnabled = True
             Me.dui_rqd.PushButtonImage = CType(resources.GetObject("dui_rqd.PushButtonImage"), System.Drawing.Image)
             Me.dui_rqd.PushButtonTooltip = Global.Aegis.My.Resources.ImageResources.rock_mass_rock_quality_designation_script1
@@ -1496,7 +1496,7 @@ Namespace DBAdmin.Ore
             Me.dui_rmr.isZeroDisplayed = False
             Me.dui_rmr.MinBaseValue = 0.0R
             Me.dui_rmr.Name = "dui_rmr"
-            Me.dui_rmr.NumberOfSignificantDigits = 0
+            Me.dui_rmr.DisplayedDigits = 0
             Me.dui_rmr.PushButtonEnabled = True
             Me.dui_rmr.PushButtonImage = CType(resources.GetObject("dui_rmr.PushButtonImage"), System.Drawing.Image)
             Me.dui_rmr.PushButtonTooltip = Global.Aegis.My.Resources.ImageResources.rock_mass_classification_script2
@@ -1512,7 +1512,7 @@ Namespace DBAdmin.Ore
             Me.dui_specific_density.isNaNDisplayed = False
             Me.dui_specific_density.isZeroDisplayed = False
             Me.dui_specific_density.Name = "dui_specific_density"
-            Me.dui_specific_density.NumberOfSignificantDigits = 0
+            Me.dui_specific_density.DisplayedDigits = 0
             Me.dui_specific_density.PushButtonEnabled = True
             Me.dui_specific_density.PushButtonImage = Nothing
             Me.SuperTooltip1.SetSuperTooltip(Me.dui_specific_density, CType(resources.GetObject("dui_specific_density.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
@@ -1527,7 +1527,7 @@ Namespace DBAdmin.Ore
             Me.dui_block_size_variance.isNaNDisplayed = False
             Me.dui_block_size_variance.isZeroDisplayed = False
             Me.dui_block_size_variance.Name = "dui_block_size_variance"
-            Me.dui_block_size_variance.NumberOfSignificantDigits = 0
+            Me.dui_block_size_variance.DisplayedDigits = 0
             Me.dui_block_size_variance.PushButtonEnabled = True
             Me.dui_block_size_variance.PushButtonImage = Nothing
             Me.SuperTooltip1.SetSuperTooltip(Me.dui_block_size_variance, CType(resources.GetObject("dui_block_size_variance.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
@@ -1542,7 +1542,7 @@ Namespace DBAdmin.Ore
             Me.dui_insitu_block_size.isNaNDisplayed = False
             Me.dui_insitu_block_size.isZeroDisplayed = False
             Me.dui_insitu_block_size.Name = "dui_insitu_block_size"
-            Me.dui_insitu_block_size.NumberOfSignificantDigits = 0
+            Me.dui_insitu_block_size.DisplayedDigits = 0
             Me.dui_insitu_block_size.PushButtonEnabled = True
             Me.dui_insitu_block_size.PushButtonImage = Nothing
             Me.SuperTooltip1.SetSuperTooltip(Me.dui_insitu_block_size, CType(resources.GetObject("dui_insitu_block_size.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
@@ -1741,7 +1741,7 @@ Namespace DBAdmin.Ore
             Me.dui_crack_velocity.isNaNDisplayed = False
             Me.dui_crack_velocity.isZeroDisplayed = False
             Me.dui_crack_velocity.Name = "dui_crack_velocity"
-            Me.dui_crack_velocity.NumberOfSignificantDigits = 0
+            Me.dui_crack_velocity.DisplayedDigits = 0
             Me.dui_crack_velocity.PushButtonEnabled = True
             Me.dui_crack_velocity.PushButtonImage = CType(resources.GetObject("dui_crack_velocity.PushButtonImage"), System.Drawing.Image)
             Me.SuperTooltip1.SetSuperTooltip(Me.dui_crack_velocity, CType(resources.GetObject("dui_crack_velocity.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
@@ -1799,7 +1799,7 @@ Namespace DBAdmin.Ore
             Me.dui_youngs_modulus.isNaNDisplayed = False
             Me.dui_youngs_modulus.isZeroDisplayed = False
             Me.dui_youngs_modulus.Name = "dui_youngs_modulus"
-            Me.dui_youngs_modulus.NumberOfSignificantDigits = 0
+            Me.dui_youngs_modulus.DisplayedDigits = 0
             Me.dui_youngs_modulus.PushButtonEnabled = True
             Me.dui_youngs_modulus.PushButtonImage = CType(resources.GetObject("dui_youngs_modulus.PushButtonImage"), System.Drawing.Image)
             Me.SuperTooltip1.SetSuperTooltip(Me.dui_youngs_modulus, CType(resources.GetObject("dui_youngs_modulus.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
@@ -1815,7 +1815,7 @@ Namespace DBAdmin.Ore
             Me.dui_poisson_ratio.isNaNDisplayed = False
             Me.dui_poisson_ratio.isZeroDisplayed = False
             Me.dui_poisson_ratio.Name = "dui_poisson_ratio"
-            Me.dui_poisson_ratio.NumberOfSignificantDigits = 0
+            Me.dui_poisson_ratio.DisplayedDigits = 0
             Me.dui_poisson_ratio.PushButtonImage = CType(resources.GetObject("dui_poisson_ratio.PushButtonImage"), System.Drawing.Image)
             Me.SuperTooltip1.SetSuperTooltip(Me.dui_poisson_ratio, CType(resources.GetObject("dui_poisson_ratio.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
             Me.dui_poisson_ratio.TabStop = False
@@ -1830,7 +1830,7 @@ Namespace DBAdmin.Ore
             Me.dui_shear_modulus.isNaNDisplayed = False
             Me.dui_shear_modulus.isZeroDisplayed = False
             Me.dui_shear_modulus.Name = "dui_shear_modulus"
-            Me.dui_shear_modulus.NumberOfSignificantDigits = 0
+            Me.dui_shear_modulus.DisplayedDigits = 0
             Me.dui_shear_modulus.PushButtonEnabled = True
             Me.dui_shear_modulus.PushButtonImage = CType(resources.GetObject("dui_shear_modulus.PushButtonImage"), System.Drawing.Image)
             Me.SuperTooltip1.SetSuperTooltip(Me.dui_shear_modulus, CType(resources.GetObject("dui_shear_modulus.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
@@ -1846,7 +1846,7 @@ Namespace DBAdmin.Ore
             Me.dui_bulk_modulus.isNaNDisplayed = False
             Me.dui_bulk_modulus.isZeroDisplayed = False
             Me.dui_bulk_modulus.Name = "dui_bulk_modulus"
-            Me.dui_bulk_modulus.NumberOfSignificantDigits = 0
+            Me.dui_bulk_modulus.DisplayedDigits = 0
             Me.dui_bulk_modulus.PushButtonEnabled = True
             Me.dui_bulk_modulus.PushButtonImage = CType(resources.GetObject("dui_bulk_modulus.PushButtonImage"), System.Drawing.Image)
             Me.SuperTooltip1.SetSuperTooltip(Me.dui_bulk_modulus, CType(resources.GetObject("dui_bulk_modulus.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
@@ -1862,7 +1862,7 @@ Namespace DBAdmin.Ore
             Me.dui_pwave.isNaNDisplayed = False
             Me.dui_pwave.isZeroDisplayed = False
             Me.dui_pwave.Name = "dui_pwave"
-            Me.dui_pwave.NumberOfSignificantDigits = 0
+            Me.dui_pwave.DisplayedDigits = 0
             Me.dui_pwave.PushButtonEnabled = True
             Me.dui_pwave.PushButtonTooltip = Global.Aegis.My.Resources.ImageResources.rock_masss_density_script3
             Me.dui_pwave.ShowPushButton = True
@@ -1878,7 +1878,7 @@ Namespace DBAdmin.Ore
             Me.dui_swave.isNaNDisplayed = False
             Me.dui_swave.isZeroDisplayed = False
             Me.dui_swave.Name = "dui_swave"
-            Me.dui_swave.NumberOfSignificantDigits = 0
+            Me.dui_swave.DisplayedDigits = 0
             Me.dui_swave.PushButtonEnabled = True
             Me.dui_swave.PushButtonTooltip = Global.Aegis.My.Resources.ImageResources.rock_masss_density_script3
             Me.dui_swave.ShowPushButton = True
@@ -1894,7 +1894,7 @@ Namespace DBAdmin.Ore
             Me.dui_facture_index.isNaNDisplayed = False
             Me.dui_facture_index.isZeroDisplayed = False
             Me.dui_facture_index.Name = "dui_facture_index"
-            Me.dui_facture_index.NumberOfSignificantDigits = 0
+            Me.dui_facture_index.DisplayedDigits = 0
             Me.dui_facture_index.PushButtonEnabled = True
             Me.dui_facture_index.PushButtonImage = CType(resources.GetObject("dui_facture_index.PushButtonImage"), System.Drawing.Image)
             Me.SuperTooltip1.SetSuperTooltip(Me.dui_facture_index, CType(resources.GetObject("dui_facture_index.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))

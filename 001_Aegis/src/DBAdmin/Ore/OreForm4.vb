@@ -55,5 +55,20 @@ Partial Public Class OreForm4
     Private _DataGridView As Object
     Private _DrillDatagrid As Stroma.Grid.GridControl
 
+    ''' <summary>
+    ''' Shows the rock for editing, or read-only with only the close button.
+    ''' </summary>
+    Public Sub New(ByVal globalSettings As GlobalSettings, ByVal item As UUBase.Common.Core.Rock, ByVal isReadOnly As Boolean, ByVal associateToolTips As Boolean)
+        InitializeComponent()
+        _global = globalSettings
+        _associateToolTips = associateToolTips
+        Controller.Rock = item
+        DisplayItem = item
+        _displayBaseUnits = _global.ActiveProject.Metric
+        SetUpForm()
+        BindData()
+        If isReadOnly Then set_readonly(Me)
+    End Sub
+
 End Class
 End Namespace

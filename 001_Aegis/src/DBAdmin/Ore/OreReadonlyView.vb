@@ -5,6 +5,15 @@ Imports UUBase.Extensions
 
 Namespace DBAdmin.Ore
     Public Class OreReadonlyView
+        ''' <summary>
+        ''' Shows the rock, read-only, with the button that adds it to the database.
+        ''' </summary>
+        Public Sub New(ByVal globalSettings As GlobalSettings, ByVal item As Rock)
+            InitializeComponent()
+            _global = globalSettings
+            SelectedRockView1.SelectedRock = item
+        End Sub
+
         Public ReadOnly Property Rock() As Rock
             Get
                 Return SelectedRockView1.SelectedRock
@@ -19,23 +28,23 @@ Namespace DBAdmin.Ore
             ' The controller changes its digit count first; the form then applies that new count,
             ' so these two lines must stay in this order.
             Me.SelectedRockView1.Controller.IncreaseDecimalDigits()
-            Me.ChangeNumberOfDecimals(Me.SelectedRockView1.Controller.NumDecimalDigits)
+            ChangeNumberOfDecimals(Me, Me.SelectedRockView1.Controller.NumDecimalDigits)
         End Sub
 
         Private Sub _decreaseDigits(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_decrease_digits.Click
             Me.SelectedRockView1.Controller.DecreaseDecimalDigits()
-            Me.ChangeNumberOfDecimals(Me.SelectedRockView1.Controller.NumDecimalDigits)
+            ChangeNumberOfDecimals(Me, Me.SelectedRockView1.Controller.NumDecimalDigits)
         End Sub
 
         Private Sub _toggleshowtrailingzeros(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_options.ShowTrailingZerosCheckedChanged
-            Me.ShowTrailingZeros(btn_options.ShowTrailingZeroesChecked)
+            ShowTrailingZeros(Me, btn_options.ShowTrailingZeroesChecked)
         End Sub
 
         Private Sub _unitsUpdatedHandler(ByVal e As System.EventArgs) Handles btn_options.MetricUnitsClick, btn_options.ImperialUnitsClick, btn_options.ProjectUnitsClick, btn_options.ControlSpecificUnitsClick
             Me.SelectedRockView1.Units = btn_options.Units
             ' Per-field unit selectors appear only in control-specific mode; the designer starts
             ' them hidden.
-            Me.ShowUnitSelectors(btn_options.Units = UnitEnumerations.DisplayUnitType.ControlSpecificUnits)
+            ShowUnitSelectors(Me, btn_options.Units = UnitEnumerations.DisplayUnitType.ControlSpecificUnits)
         End Sub
 
         Private Sub _ok(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_ok.Click

@@ -512,7 +512,7 @@ Namespace DBAdmin.Primer
             resources.ApplyResources(Me.DetonationPressureDoubleInput, "DetonationPressureDoubleInput")
             Me.DetonationPressureDoubleInput.MinBaseValue = 0.0R
             Me.DetonationPressureDoubleInput.Name = "DetonationPressureDoubleInput"
-            Me.DetonationPressureDoubleInput.NumberOfSignificantDigits = 3
+            Me.DetonationPressureDoubleInput.DisplayedDigits = 3
             Me.DetonationPressureDoubleInput.PushButtonImage = Nothing
             Me.DetonationPressureDoubleInput.WidthOfUnitSelector = 58
             '
@@ -536,7 +536,7 @@ Namespace DBAdmin.Primer
             resources.ApplyResources(Me.DetonationVelocityDoubleInput, "DetonationVelocityDoubleInput")
             Me.DetonationVelocityDoubleInput.MinBaseValue = 0.0R
             Me.DetonationVelocityDoubleInput.Name = "DetonationVelocityDoubleInput"
-            Me.DetonationVelocityDoubleInput.NumberOfSignificantDigits = 3
+            Me.DetonationVelocityDoubleInput.DisplayedDigits = 3
             Me.DetonationVelocityDoubleInput.PushButtonImage = Nothing
             Me.DetonationVelocityDoubleInput.WidthOfUnitSelector = 58
             '
@@ -560,7 +560,7 @@ Namespace DBAdmin.Primer
             resources.ApplyResources(Me.DetonatorSensitivityDoubleInput, "DetonatorSensitivityDoubleInput")
             Me.DetonatorSensitivityDoubleInput.MinBaseValue = 0.0R
             Me.DetonatorSensitivityDoubleInput.Name = "DetonatorSensitivityDoubleInput"
-            Me.DetonatorSensitivityDoubleInput.NumberOfSignificantDigits = 3
+            Me.DetonatorSensitivityDoubleInput.DisplayedDigits = 3
             Me.DetonatorSensitivityDoubleInput.PushButtonImage = Nothing
             Me.DetonatorSensitivityDoubleInput.WidthOfUnitSelector = 58
             '
@@ -584,7 +584,7 @@ Namespace DBAdmin.Primer
             resources.ApplyResources(Me.PrimacordSensitivityDoubleInput, "PrimacordSensitivityDoubleInput")
             Me.PrimacordSensitivityDoubleInput.MinBaseValue = 0.0R
             Me.PrimacordSensitivityDoubleInput.Name = "PrimacordSensitivityDoubleInput"
-            Me.PrimacordSensitivityDoubleInput.NumberOfSignificantDigits = 3
+            Me.PrimacordSensitivityDoubleInput.DisplayedDigits = 3
             Me.PrimacordSensitivityDoubleInput.PushButtonImage = Nothing
             Me.PrimacordSensitivityDoubleInput.WidthOfUnitSelector = 58
             '
@@ -626,7 +626,7 @@ Namespace DBAdmin.Primer
             resources.ApplyResources(Me.WeightDoubleInput, "WeightDoubleInput")
             Me.WeightDoubleInput.MinBaseValue = 0.0R
             Me.WeightDoubleInput.Name = "WeightDoubleInput"
-            Me.WeightDoubleInput.NumberOfSignificantDigits = 3
+            Me.WeightDoubleInput.DisplayedDigits = 3
             Me.WeightDoubleInput.PushButtonImage = Nothing
             Me.WeightDoubleInput.WidthOfUnitSelector = 58
             '
@@ -650,7 +650,7 @@ Namespace DBAdmin.Primer
             resources.ApplyResources(Me.DensityDoubleInput, "DensityDoubleInput")
             Me.DensityDoubleInput.MinBaseValue = 0.0R
             Me.DensityDoubleInput.Name = "DensityDoubleInput"
-            Me.DensityDoubleInput.NumberOfSignificantDigits = 3
+            Me.DensityDoubleInput.DisplayedDigits = 3
             Me.DensityDoubleInput.PushButtonImage = Nothing
             Me.DensityDoubleInput.WidthOfUnitSelector = 58
             '
@@ -674,7 +674,7 @@ Namespace DBAdmin.Primer
             resources.ApplyResources(Me.DiameterDoubleInput, "DiameterDoubleInput")
             Me.DiameterDoubleInput.MinBaseValue = 0.0R
             Me.DiameterDoubleInput.Name = "DiameterDoubleInput"
-            Me.DiameterDoubleInput.NumberOfSignificantDigits = 3
+            Me.DiameterDoubleInput.DisplayedDigits = 3
             Me.DiameterDoubleInput.PushButtonImage = Nothing
             Me.DiameterDoubleInput.WidthOfUnitSelector = 58
             '
@@ -698,7 +698,7 @@ Namespace DBAdmin.Primer
             resources.ApplyResources(Me.LengthDoubleInput, "LengthDoubleInput")
             Me.LengthDoubleInput.MinBaseValue = 0.0R
             Me.LengthDoubleInput.Name = "LengthDoubleInput"
-            Me.LengthDoubleInput.NumberOfSignificantDigits = 3
+            Me.LengthDoubleInput.DisplayedDigits = 3
             Me.LengthDoubleInput.PushButtonImage = Nothing
             Me.LengthDoubleInput.WidthOfUnitSelector = 58
             '

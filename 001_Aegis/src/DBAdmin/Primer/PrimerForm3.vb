@@ -32,10 +32,50 @@ Namespace DBAdmin.Primer
 
         End Sub
 
+        ''' <summary>
+        ''' Shows the primer for editing, or read-only; the button that adds it to the database is
+        ''' shown on request.
+        ''' </summary>
+        Public Sub New(ByVal globalSettings As GlobalSettings, ByVal item As UUBase.Common.Core.Primer, ByVal isReadOnly As Boolean)
+            Me.New(globalSettings, item, isReadOnly, False)
+        End Sub
+
+        Public Sub New(ByVal globalSettings As GlobalSettings, ByVal item As UUBase.Common.Core.Primer, ByVal isReadOnly As Boolean, ByVal showAddToDatabase As Boolean)
+            Me.New()
+            _global = globalSettings
+            Primer = item
+            DisplayItem = item
+            grid_name_and_id.PrimaryGrid.DataSource = New BindingList(Of PrimerNameAndId)({New PrimerNameAndId(item)})
+            DataBindings.Add(PI_DOCUMENTTABNAME, item, NameOf(item.Name), True, DataSourceUpdateMode.OnPropertyChanged)
+            ManufacturerNameTextBox.DataBindings.Add("Text", item, NameOf(item.ManufacturerName), True, DataSourceUpdateMode.OnPropertyChanged)
+            MiningMethodTextBox.DataBindings.Add("Text", item, NameOf(item.MiningMethod), True, DataSourceUpdateMode.OnPropertyChanged)
+            DataSourceTextBox.DataBindings.Add("Text", item, NameOf(item.Datasource), True, DataSourceUpdateMode.OnPropertyChanged)
+            FumeClassTextbox.DataBindings.Add("Text", item, NameOf(item.FumeClass), True, DataSourceUpdateMode.OnPropertyChanged)
+            txt_comments1.DataBindings.Add(EnhancedRichTextbox.PI_RICH_TEXT, item, NameOf(item.Comments), True, DataSourceUpdateMode.OnPropertyChanged)
+            CapwellsInput.DataBindings.Add("Value", item, NameOf(item.Capwells), True, DataSourceUpdateMode.OnPropertyChanged)
+            PrimacordTunnelsInput.DataBindings.Add("Value", item, NameOf(item.PrimacordTunnels), True, DataSourceUpdateMode.OnPropertyChanged)
+            For Each pair In {Tuple.Create(LengthDoubleInput, NameOf(item.Length)), Tuple.Create(DiameterDoubleInput, NameOf(item.Diameter)),
+                               Tuple.Create(DensityDoubleInput, NameOf(item.Density)), Tuple.Create(WeightDoubleInput, NameOf(item.UnitWeight)),
+                               Tuple.Create(DetonationVelocityDoubleInput, NameOf(item.DetonationVelocity)), Tuple.Create(DetonationPressureDoubleInput, NameOf(item.DetonationPressure)),
+                               Tuple.Create(DetonatorSensitivityDoubleInput, NameOf(item.DetonatorSensitivity)), Tuple.Create(PrimacordSensitivityDoubleInput, NameOf(item.PrimacordSensitivity))}
+                pair.Item1.DataBindings.Add(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, item, pair.Item2, True, DataSourceUpdateMode.OnValidation)
+            Next
+            PrimerColorPicker.SelectedColor = item.Color
+            _DisplayBaseUnits = _global.ActiveProject.Metric
+            PrimerPropertiesForm_DisplayBaseUnits()
+            btn_add_primer.Visible = showAddToDatabase
+            panel_identification.Enabled = Not isReadOnly
+            panel_general.Enabled = Not isReadOnly
+        End Sub
+
 
         Public Class PrimerNameAndId
 
             Private _Primer As UUBase.Common.Core.Primer
+
+            Public Sub New(primer As UUBase.Common.Core.Primer)
+                _Primer = primer
+            End Sub
 
             Public Property Name As String
                 Get
@@ -104,7 +144,7 @@ Namespace DBAdmin.Primer
 
                 _Primer = PrimerPropertiesFormvalue
                 ' NameOf gives "Primer", which matches PI_PRIMER.
-                OnPropertyChanged(NameOf(PrimerPropertiesForm.Primer))
+                OnPropertyChanged(NameOf(PrimerForm3.Primer))
 
 
             End Set
@@ -175,7 +215,7 @@ Namespace DBAdmin.Primer
         End Sub
 
         Private Sub btn_auto_show_unit_selectors_ShowUnitSelectorsCheckedChanged(a As Object, b As EventArgs) Handles btn_options.ShowUnitSelectorsCheckedChanged
-            Me.ShowUnitSelectors(btn_options.ShowUnitSelectorsChecked)
+            ShowUnitSelectors(Me, btn_options.ShowUnitSelectorsChecked)
         End Sub
 
         Private Sub btn_increase_digits_Click(a As Object, b As EventArgs) Handles btn_increase_digits.Click
@@ -184,18 +224,18 @@ Namespace DBAdmin.Primer
             If _NumberOfDecimals < 15 Then
                 _NumberOfDecimals += 1
             End If
-            Me.ChangeNumberOfDecimals(_NumberOfDecimals)
+            ChangeNumberOfDecimals(Me, _NumberOfDecimals)
 
         End Sub
         Private Sub btn_decrease_digits_Click(a As Object, b As EventArgs) Handles btn_decrease_digits.Click
             If _NumberOfDecimals > 0 Then
                 _NumberOfDecimals -= 1
             End If
-            Me.ChangeNumberOfDecimals(_NumberOfDecimals)
+            ChangeNumberOfDecimals(Me, _NumberOfDecimals)
 
         End Sub
         Private Sub btn_show_trailing_zeroes_ShowTrailingZeroesCheckedChanged(sender As Object, e As EventArgs) Handles btn_options.ShowTrailingZerosCheckedChanged
-            Me.ShowTrailingZeros(btn_options.ShowTrailingZeroesChecked)
+            ShowTrailingZeros(Me, btn_options.ShowTrailingZeroesChecked)
         End Sub
 
 
@@ -203,7 +243,7 @@ Namespace DBAdmin.Primer
             ' The tab is the first character of a resource string, so an empty resource makes
             ' First throw. Both the plain click and the Excel copy go through here, so both
             ' produce tab-separated text.
-            My.Computer.Clipboard.SetText(CopyDataToString(Global.Aegis.My.Resources.UI_Strings.str_character_tab.ToCharArray.First))
+            My.Computer.Clipboard.SetText(CopyDataToString(vbTab.ToCharArray.First))
         End Sub
 
 

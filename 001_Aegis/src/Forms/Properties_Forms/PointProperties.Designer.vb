@@ -33,7 +33,7 @@ Partial Class PointProperties
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(PointProperties))
         Me.SuperTabControlPanel3 = New DevComponents.DotNetBar.SuperTabControlPanel()
         Me.PanelEx4 = New DevComponents.DotNetBar.PanelEx()
-        Me.PropertyViewer = New Aegis.Forms.Properties_Forms.PropertyViewer()
+        Me.PropertyViewer = New Global.Aegis.PropertyViewer()
         Me.SuperTabItem3 = New DevComponents.DotNetBar.SuperTabItem()
         Me.CopyButtonItem = New DevComponents.DotNetBar.ButtonItem()
         Me.PanelEx1 = New DevComponents.DotNetBar.PanelEx()
@@ -584,7 +584,7 @@ Partial Class PointProperties
     Friend WithEvents SuperTabControlPanel3 As DevComponents.DotNetBar.SuperTabControlPanel
     Friend WithEvents PanelEx4 As DevComponents.DotNetBar.PanelEx
     Friend WithEvents SuperTabItem3 As DevComponents.DotNetBar.SuperTabItem
-    Friend WithEvents PropertyViewer As Aegis.Forms.Properties_Forms.PropertyViewer
+    Friend WithEvents PropertyViewer As Global.Aegis.PropertyViewer
     Friend WithEvents GroupPanel4 As DevComponents.DotNetBar.Controls.GroupPanel
     Friend WithEvents SuperTooltip1 As DevComponents.DotNetBar.SuperTooltip
     Friend WithEvents lbl_source_file As DevExpress.XtraEditors.LabelControl

@@ -2,7 +2,7 @@ Imports UUBase.Licensing.Interfaces.Dongle
 
 Namespace Licensing.EventArguments
 ''' <summary>
-''' KeyState stays Nothing until assigned; the constructor never sets it.
+''' KeyState is the state the raiser hands in; Nothing when no key was read.
 ''' </summary>
 Public Class AegisKeyStateEventArgs
     Inherits EventArgs
@@ -17,6 +17,10 @@ Public Class AegisKeyStateEventArgs
     End Property
 
     Private mKeyState As IAegisKeyState
+
+    Public Sub New(keyState As IAegisKeyState)
+        mKeyState = keyState
+    End Sub
 
 
 End Class

@@ -8,10 +8,14 @@ Namespace Licensing.EventArguments
 
 #Region "Properties"
         ''' <summary>
-        ''' Typed as IDMLicense, so any implementation fits; Nothing unless set.
+        ''' Typed as IDMLicense, so any implementation fits.
         ''' </summary>
         Public Property DatamineLicense As IDMLicense
 #End Region
+
+        Public Sub New(datamineLicense As IDMLicense)
+            Me.DatamineLicense = datamineLicense
+        End Sub
 
     End Class
 End Namespace

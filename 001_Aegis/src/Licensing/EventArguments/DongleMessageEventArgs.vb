@@ -14,5 +14,11 @@ Namespace Licensing.EventArguments
 
 #End Region
 
+        Public Sub New(message As String, saveProject As Boolean, licenseKey As UUBase.Licensing.Interfaces.Dongle.IAegisKeyState)
+            Me.Message = message
+            Me.SaveProject = saveProject
+            Me.LicenseKey = licenseKey
+        End Sub
+
     End Class
 End Namespace

@@ -6,6 +6,13 @@ Namespace Licensing.EventArguments
         Public Property SaveProject As Boolean
 
 #End Region
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(saveProject As Boolean)
+            Me.SaveProject = saveProject
+        End Sub
     End Class
 
     Public Class SimpleMessageEventArgs
@@ -15,6 +22,10 @@ Namespace Licensing.EventArguments
         Public Property Message As String
 
 #End Region
+
+        Public Sub New(message As String)
+            Me.Message = message
+        End Sub
     End Class
 
 

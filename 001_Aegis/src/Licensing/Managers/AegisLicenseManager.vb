@@ -111,10 +111,10 @@ Namespace Licensing.Managers
             End If
 
             ' The singleton settings are loaded only when none were injected. MachineType is set
-            ' first so Load sees Desktop.
+            ' first so Load reads the client's settings.
             If _LicensingSettings Is Nothing Then
-                MachineInformationService.MachineType = calmeZo.Licensing.Common.Extensions.MachineType.Desktop
-                calmeZo.Licensing.Common.Base.Settings.Instance.Load(calmeZo.Licensing.Common.Extensions.MachineType.Desktop, False)
+                MachineInformationService.MachineType = calmeZo.Licensing.Common.Extensions.MachineType.Client
+                calmeZo.Licensing.Common.Base.Settings.Instance.Load(calmeZo.Licensing.Common.Extensions.MachineType.Client, False)
             End If
 
             CLicensingService = If(_LicensingClientService, LicensingService.Client)
@@ -255,8 +255,8 @@ Namespace Licensing.Managers
             Else
                 Logging.LogManager.GetDefaultContextLogger.Information("Falling back to Aegis client/server licensing")
                 Logging.LogManager.GetDefaultContextLogger.Information("Updating the status message")
-                If ApplicationState.MainForm IsNot Nothing Then
-                    ApplicationState.MainForm.StatusMessage = My.Resources.UI_Strings.str_Launching_License_Dialog
+                If Global.ad.Main.Main5 IsNot Nothing Then
+                    Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_Launching_License_Dialog
                 End If
 
                 Logging.LogManager.GetDefaultContextLogger.Information("Setting up the Aegis licensing settings")

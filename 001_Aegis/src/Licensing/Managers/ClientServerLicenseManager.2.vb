@@ -20,40 +20,39 @@ Namespace Licensing.Managers
       Dim status As WebServerStatus
       Dim registrationStatus As RegistrationStatus
 
-      Logger.Debug(GlobalSettings.LocalaizationHelper.LngStr_LicensingClientServer_SkiipInitialCheck)
+      Log.Debug("Using client/server licensing.")
 
-      If AppGlobals.Instance.RegLi IsNot Nothing Then
+      If Global.ad.Main.Main5 IsNot Nothing Then
 
-        AppGlobals.Instance.RegLi.StatusMessage = My.Resources.UI_Strings.str_UsingClientServerLicense
-        AppGlobals.Instance.RegLi.TopMost = False
+        Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_UsingClientServerLicense
+        Global.ad.Main.Main5.TopMost = False
 
       End If
 
-      Logger.Debug("Checking master certificate.")
+      Log.Debug("Checking master certificate.")
 
       If Not X509CertificateService.IsMasterCertificateInstalled() Then
 
-        Logger.Debug("Installing master certificate.")
-        _licenseService.InstallMasterCertificate()
+        Log.Debug("Installing master certificate.")
+        X509CertificateService.InstallMasterCertificate()
 
       End If
 
-      If _appSettings?.LicenseSettings IsNot Nothing AndAlso
-         _appSettings.LicenseSettings.ReadOnlyModeOnStartup Then
+      If _settings?.LicenseSettings IsNot Nothing AndAlso
+         _settings.LicenseSettings.ReadOnlyModeOnStartup Then
 
-        Logger.Debug("Read-only mode on startup.")
+        Log.Debug("Read-only mode on startup.")
         UseDemoLicense()
         Exit Function
 
       End If
 
-      If String.IsNullOrEmpty(_apiServerSettings.LicensingUrl) OrElse
-         _apiServerSettings.ApiPort < 1 OrElse
-         _appSettings.LicenseSettings.ServerType = LicensingEnums.ServerType.None Then
+      If String.IsNullOrEmpty(_licensingLibSettings.LicensingUrl) OrElse
+         _licensingLibSettings.ApiPort < 1 Then
 
-        If AppGlobals.Instance.RegLi IsNot Nothing Then
+        If Global.ad.Main.Main5 IsNot Nothing Then
 
-          AppGlobals.Instance.RegLi.StatusMessage = My.Resources.UI_Strings.str_SearchingForLocalServer
+          Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_SearchingForLocalServer
 
         End If
 
@@ -65,16 +64,16 @@ Namespace Licensing.Managers
         End If
 
         localSettings = New calmeZo.Licensing.Common.Base.Settings()
-        localSettings.Load()
+        localSettings.Load(MachineType.None)
 
         Await localSettings.ReadLocalServerLocation()
 
         If Not String.IsNullOrEmpty(localSettings?.LicensingUrl) AndAlso localSettings?.ApiPort > 0 Then
 
           'uh, we got something
-          _appSettings.LicenseSettings.ServerType = LicensingEnums.ServerType.Local
-          _apiServerSettings.LicensingUrl = localSettings.LicensingUrl
-          _apiServerSettings.ApiPort = localSettings.ApiPort
+          _settings.LicenseSettings.ServerType = LicensingEnums.ServerType.Local
+          _licensingLibSettings.LicensingUrl = localSettings.LicensingUrl
+          _licensingLibSettings.ApiPort = localSettings.ApiPort
 
         Else
 
@@ -85,50 +84,50 @@ Namespace Licensing.Managers
 
       End If
 
-      status = Await _licenseService.CheckWebServerStatusAsync
+      status = Await _licensingService.CheckWebServerStatusAsync
 
-      registrationStatus = Await _licenseService.CheckRegistrationStatusAsync
+      registrationStatus = Await _licensingService.CheckRegistrationAsync()
 
-      If AppGlobals.Instance.RegLi IsNot Nothing Then
+      If Global.ad.Main.Main5 IsNot Nothing Then
 
-        AppGlobals.Instance.RegLi.StatusMessage = My.Resources.UI_Strings.str_CheckingForRemoteServer
+        Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_CheckingForRemoteServer
 
       End If
 
-      If status = WebServerStatus.Running AndAlso
-         registrationStatus = RegistrationStatus.NotFound Then
+      If status = WebServerStatus.Online AndAlso
+         registrationStatus = RegistrationStatus.NotRegistered Then
 
-        Logger.Debug(GlobalSettings.LocalaizationHelper.LngStr_AttemptToUpdateApi)
+        Log.Debug("Client not registered; registering it with the server.")
 
-        Await _licenseService.RegisterClientAsync
+        Await _licensingService.UpdateLicenseInformationAsync()
 
-      ElseIf status = WebServerStatus.Running AndAlso
+      ElseIf status = WebServerStatus.Online AndAlso
              registrationStatus = RegistrationStatus.Invalid Then
 
-        Logger.Debug(GlobalSettings.LocalaizationHelper.LngStr_ApiInstalledButNotRunning)
-        Logger.Debug(GlobalSettings.LocalaizationHelper.LngStr_UnregisteringClient)
+        Log.Debug("Client registration is invalid.")
+        Log.Debug("Unregistering client.")
 
-        Await _licenseService.UnregisterClientAsync
+        Await _licensingService.UnregisterClientAsync
 
-        Logger.Debug("Registering client.")
+        Log.Debug("Registering client.")
 
-        Await _licenseService.RegisterClientAsync
+        Await _licensingService.UpdateLicenseInformationAsync()
 
       End If
 
-      status = Await _licenseService.CheckWebServerStatusAsync
+      status = Await _licensingService.CheckWebServerStatusAsync
 
-      registrationStatus = Await _licenseService.CheckRegistrationStatusAsync
+      registrationStatus = Await _licensingService.CheckRegistrationAsync()
 
       If registrationStatus <> RegistrationStatus.Registered AndAlso
-         status <> WebServerStatus.Running Then
+         status <> WebServerStatus.Online Then
 
         UseDemoLicense()
         Exit Function
 
       End If
 
-      If status = WebServerStatus.Running Then
+      If status = WebServerStatus.Online Then
 
         If registrationStatus <> RegistrationStatus.Registered Then
 
@@ -137,41 +136,41 @@ Namespace Licensing.Managers
 
         End If
 
-        Await CheckForClientServerUpdate()
+        Await CheckLicensesAboutToExpireAsync()
 
-        If _appSettings?.LicenseSettings IsNot Nothing AndAlso
-           _appSettings.LicenseSettings.ReadOnlyModeOnStartup Then
+        If _settings?.LicenseSettings IsNot Nothing AndAlso
+           _settings.LicenseSettings.ReadOnlyModeOnStartup Then
 
           UseDemoLicense()
           Exit Function
 
         End If
 
-        Await CheckRegistration()
+        Await _licensingService.UpdateLicenseInformationAsync()
 
-        If Await IsRemoteLicenseAvailable() Then
+        If Await AreServerModulesAvailable() Then
 
-          If Not Await ValidateRemoteLicense() Then
+          If Not Await HasValidDesignerLicense() Then
 
-            Logger.Debug("Remote license validation failed.")
+            Log.Debug("Remote license validation failed.")
 
           End If
 
-          Await ActivateRemoteLicense()
+          Await CheckWebServerLicensesAvailable()
 
         Else
 
-          Logger.Debug("No remote license available.")
+          Log.Debug("No remote license available.")
 
-          Await RequestRemoteLicense()
+          Await CheckServerLicense()
 
         End If
 
       Else
 
-        Logger.Debug("Checking designer availability.")
+        Log.Debug("Checking designer availability.")
 
-        Dim isAvailable = Await _licenseService.IsDesignerAvailable
+        Dim isAvailable = Await _licensingService.HasAnalyzerOrDesignerOnlyLicenseAsync()
 
         If isAvailable = False Then
 
@@ -180,13 +179,22 @@ Namespace Licensing.Managers
 
         End If
 
-        Await ActivateRemoteLicense()
+        Await CheckWebServerLicensesAvailable()
 
       End If
 
     End Function
 
 #End Region
+
+    ''' <summary>
+    ''' Without a licence from the server the application runs as a demo: no licence is held, so
+    ''' the main window stays locked.
+    ''' </summary>
+    Private Sub UseDemoLicense()
+      Log.Debug("No client/server licence; running without a licence.")
+      _settings.SetLicense(Nothing)
+    End Sub
 
   End Class
 

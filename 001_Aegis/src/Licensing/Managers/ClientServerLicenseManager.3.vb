@@ -17,11 +17,11 @@ Namespace Licensing.Managers
         ''' does nothing and raises no error.
         ''' </summary>
         Public Async Function UnRegisterClient() As Task
-            Dim webServerStatus = Await _licensingClient.CheckWebServerStatusAsync()
-            Dim registrationStatus = Await _licensingClient.CheckRegistrationStatusAsync()
+            Dim webServerStatus = Await _licensingService.CheckWebServerStatusAsync()
+            Dim registrationStatus = Await _licensingService.CheckRegistrationAsync()
             If webServerStatus = WebServerStatus.Online AndAlso
                 registrationStatus = RegistrationStatus.Registered Then
-                Await _licensingClient.UnregisterClientAsync()
+                Await _licensingService.UnregisterClientAsync()
             End If
         End Function
 
@@ -29,8 +29,8 @@ Namespace Licensing.Managers
         ''' forced runs the check-in regardless of the CheckInOptions setting.
         ''' </summary>
         Public Async Function CheckInAegisLicense(Optional forced As Boolean = False) As Task
-            Logger.Debug("Starting AEGIS license check-in...")
-            Logger.Debug("CheckInAegisLicense-currently monitoring licenses: {CurrentlyMonitoringLicenses}", CurrentlyMonitoringLicenses)
+            Log.Debug("Starting AEGIS license check-in...")
+            Log.Debug("CheckInAegisLicense-currently monitoring licenses: {CurrentlyMonitoringLicenses}", CurrentlyMonitoringLicenses)
 
             ' Monitoring is paused before any check-in work and is not resumed here on any path.
             If CurrentlyMonitoringLicenses Then
@@ -39,73 +39,73 @@ Namespace Licensing.Managers
 
             ' Not applies to the whole comparison, so check-in proceeds when the option is OnExit
             ' or when forced is True.
-            If Not _globalSettings?.LicenseSettings.CheckInOptions = LicensingEnums.CheckInOptions.OnExit AndAlso Not forced Then
-                Logger.Debug("CheckInAegisLicense-check-in on exit is not enabled, licenses are not checked in.")
+            If Not _settings?.LicenseSettings.CheckInOptions = LicensingEnums.CheckInOptions.OnExit AndAlso Not forced Then
+                Log.Debug("CheckInAegisLicense-check-in on exit is not enabled, licenses are not checked in.")
 
-                ' CheckingInFinished is raised even though nothing was checked in, so listeners
+                ' CheckInComplete is raised even though nothing was checked in, so listeners
                 ' waiting for it still continue.
-                RaiseEvent CheckingInFinished(Me, New EventArgs())
+                RaiseEvent CheckInComplete(Me, New EventArgs())
             Else
-                Dim webServerStatus = Await _licensingClient.CheckWebServerStatusAsync()
-                Dim designerOnline = Await _licensingClient.IsDesignerAvailable()
+                Dim webServerStatus = Await _licensingService.CheckWebServerStatusAsync()
+                Dim designerOnline = Await _licensingService.HasAnalyzerOrDesignerOnlyLicenseAsync()
 
-                Logger.Debug("CheckInAegisLicense-Creating new successful event token. webServer status is {@webServerStatus}.", webServerStatus)
-                Logger.Debug("CheckInAegisLicense-designerOnline {designerOnline}.", designerOnline)
+                Log.Debug("CheckInAegisLicense-Creating new successful event token. webServer status is {@webServerStatus}.", webServerStatus)
+                Log.Debug("CheckInAegisLicense-designerOnline {designerOnline}.", designerOnline)
 
                 ' The Offline failure is raised only when the web server is down while the
                 ' designer is still reachable. If both are down, the code still goes on to attempt
                 ' CheckInDesignerAsync.
                 If webServerStatus <> WebServerStatus.Online AndAlso
                    designerOnline Then
-                    Logger.Debug("CheckInAegisLicense-signing out of designer")
+                    Log.Debug("CheckInAegisLicense-signing out of designer")
 
                     RaiseEvent CheckInFailed(Me, New CheckInFailedEventArgs(CheckInFailedEventArgs.FailureType.Offline))
 
-                    Logger.Debug("CheckInAegisLicense-designer check-in failed, user will be signed-out")
+                    Log.Debug("CheckInAegisLicense-designer check-in failed, user will be signed-out")
                 Else
-                    Logger.Debug("CheckInAegisLicense-we checked in designer user.")
+                    Log.Debug("CheckInAegisLicense-we checked in designer user.")
 
-                    Await _licensingClient.CheckInDesignerAsync()
+                    Await _licensingService.CheckInDesignerAsync()
 
                     ' These queries run after the check-in, so any license still held here means
                     ' the check-in did not take effect.
-                    Dim hasAnalyzerLicense = Await _licensingClient.HasAnalyzerOnlyLicense()
-                    Dim hasDesignerAnalyzerLicense = Await _licensingClient.HasDesignerAnalyzerLicense()
-                    Dim hasDesignerLicense = Await _licensingClient.HasDesignerOnlyLicense()
+                    Dim hasAnalyzerLicense = Await _licensingService.HasAnalyzerOnlyLicenseAsync()
+                    Dim hasDesignerAnalyzerLicense = Await _licensingService.HasDesignerAnalyzerLicenseAsync()
+                    Dim hasDesignerLicense = Await _licensingService.HasDesignerOnlyLicenseAsync()
 
-                    Logger.Debug("Checking-in AEGIS licenses...")
-                    Logger.Debug("hasAnalyzerLicense: {hasAnalyzerLicense}", hasAnalyzerLicense)
-                    Logger.Debug("hasDesignerAnalyzerLicense: {hasDesignerAnalyzerLicense}", hasDesignerAnalyzerLicense)
-                    Logger.Debug("hasDesignerLicense: {hasDesignerLicense}", hasDesignerLicense)
+                    Log.Debug("Checking-in AEGIS licenses...")
+                    Log.Debug("hasAnalyzerLicense: {hasAnalyzerLicense}", hasAnalyzerLicense)
+                    Log.Debug("hasDesignerAnalyzerLicense: {hasDesignerAnalyzerLicense}", hasDesignerAnalyzerLicense)
+                    Log.Debug("hasDesignerLicense: {hasDesignerLicense}", hasDesignerLicense)
 
                     'A designer-related license is still held after the check-in
                     If hasAnalyzerLicense OrElse hasDesignerAnalyzerLicense OrElse hasDesignerLicense Then
-                        Logger.Debug("CheckInAegisLicense-either sign-out of designer or log out of the program")
+                        Log.Debug("CheckInAegisLicense-either sign-out of designer or log out of the program")
 
                         RaiseEvent CheckInFailed(Me, New CheckInFailedEventArgs(CheckInFailedEventArgs.FailureType.CanNotCheckIn))
                     Else
-                        Logger.Debug("CheckInAegisLicense-We can't check-in license. We either are not online or user's license key has timed out")
+                        Log.Debug("CheckInAegisLicense-We can't check-in license. We either are not online or user's license key has timed out")
 
                         ' The original license is restored before CheckingInFinished is raised, so
                         ' listeners see the restored license.
-                        _globalSettings.SetLicense(Await GetCurrentAegisLicense())
+                        _settings.SetLicense(Await GetCurrentAegisLicense())
 
-                        Logger.Debug("CheckInAegisLicense-returned to original pre-checkout license")
+                        Log.Debug("CheckInAegisLicense-returned to original pre-checkout license")
 
-                        RaiseEvent CheckingInFinished(Me, New EventArgs())
+                        RaiseEvent CheckInComplete(Me, New EventArgs())
 
-                        Logger.Debug("Finished CheckInAeigsLicense")
+                        Log.Debug("Finished CheckInAeigsLicense")
                     End If
                 End If
             End If
         End Function
 
         Public Async Function GetWebServerStatus() As Task(Of WebServerStatus)
-            Logger.Debug("Checking web server status...")
+            Log.Debug("Checking web server status...")
 
-            Dim webServerStatus = Await _licensingClient.CheckWebServerStatusAsync()
+            Dim webServerStatus = Await _licensingService.CheckWebServerStatusAsync()
 
-            Logger.Debug("CheckInAegisLicense-Creating new successful event token. webServer status is {@webServerStatus}.", webServerStatus)
+            Log.Debug("CheckInAegisLicense-Creating new successful event token. webServer status is {@webServerStatus}.", webServerStatus)
 
             Return webServerStatus
         End Function

@@ -16,9 +16,9 @@ Partial Public Class ClientServerLicenseManager
         ' Developer mode is always off in the returned license.
         Dim developerLicenseOptions As New AegisLicense.DeveloperOptions With {.DeveloperMode = False}
 
-        Dim hasValidDesignerLicense = Await Client.IsDesignerAvailable()
+        Dim hasValidDesignerLicense = Await _licensingService.HasAnalyzerOrDesignerOnlyLicenseAsync()
 
-        Dim hasValidAnalyzerLicense = Await Client.IsAnalyzerAvailable()
+        Dim hasValidAnalyzerLicense = Await _licensingService.IsAnalyzerAvailableAsync()
 
         ' Analyzer options are built only when the designer is available, so a valid analyzer
         ' license alone still yields Nothing.
@@ -50,7 +50,7 @@ Partial Public Class ClientServerLicenseManager
     Public Async Function HasValidDesignerLicense() As Task(Of Boolean)
 
         Log.Debug("Licensing: HasValidDesignerLicense debugger attached or not EXE, returing true")
-        Dim activated As Boolean = Await Client.IsDesignerAvailable()
+        Dim activated As Boolean = Await _licensingService.HasAnalyzerOrDesignerOnlyLicenseAsync()
         Log.Debug("Licensing: HasValidDesignerLicense Returning {activated}", activated)
         Return activated
 
@@ -59,8 +59,8 @@ Partial Public Class ClientServerLicenseManager
 
         Dim missingModule As LicensingEnums.AegisLicenseModules = LicensingEnums.AegisLicenseModules.None
 
-        Dim isDesignerModuleValid = Await Client.IsDesignerAvailable()
-        Dim isAnalyzerModuleValid = Await Client.IsAnalyzerAvailable()
+        Dim isDesignerModuleValid = Await _licensingService.HasAnalyzerOrDesignerOnlyLicenseAsync()
+        Dim isAnalyzerModuleValid = Await _licensingService.IsAnalyzerAvailableAsync()
 
         ' Nothing is reported missing when no modules are to be maintained, even though both
         ' availability checks have already run.
@@ -86,8 +86,8 @@ Partial Public Class ClientServerLicenseManager
     End Function
     Public Async Function GetMissingOrExpiredServerModules() As Task(Of LicenseModules)
 
-        Dim isDesignerModuleValid = Await Client.IsDesignerAvailable()
-        Dim isAnalyzerModuleValid = Await Client.IsAnalyzerAvailable()
+        Dim isDesignerModuleValid = Await _licensingService.HasAnalyzerOrDesignerOnlyLicenseAsync()
+        Dim isAnalyzerModuleValid = Await _licensingService.IsAnalyzerAvailableAsync()
 
 
         Dim lm = New LicenseModules
@@ -95,11 +95,11 @@ Partial Public Class ClientServerLicenseManager
         ' A module is marked Basic only when it is maintained and unavailable; otherwise its field
         ' keeps its default, and a new object is always returned.
         If ModulesToMaintain.HasFlag(LicensingEnums.AegisLicenseModules.Designer) AndAlso Not isDesignerModuleValid Then
-            lm.DesignerModule = calmeZo.Licensing.Common.Extensions.DesignerModule.Basic
+            lm.DesignerModule = calmeZo.Licensing.Common.Extensions.DesignerModule.DesignerModule
         End If
 
         If ModulesToMaintain.HasFlag(LicensingEnums.AegisLicenseModules.Analyzer) AndAlso Not isAnalyzerModuleValid Then
-            lm.AnalyzerModule = calmeZo.Licensing.Common.Extensions.AnalyzerModule.Basic
+            lm.AnalyzerModule = calmeZo.Licensing.Common.Extensions.AnalyzerModule.AnalyzerModule
         End If
 
         Return lm

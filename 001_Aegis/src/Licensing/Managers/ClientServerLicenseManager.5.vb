@@ -18,7 +18,7 @@ Namespace Licensing.Managers
         ''' </summary>
         Public Async Sub MaintainCertificates(Optional aegisLicenseModules As LicensingEnums.AegisLicenseModules = LicensingEnums.AegisLicenseModules.None)
 
-            Logger.Debug(AegisMessages.MaintainCertificateNewLoopStarted)
+            Log.Debug("Maintaining certificates: monitoring restarts.")
 
             ' Pause the monitoring only if the license manager is monitoring
             If CurrentlyMonitoringLicenses Then
@@ -36,13 +36,13 @@ Namespace Licensing.Managers
         Public Async Function ContactSupport() As Task
 
             'Get the current server logs
-            Dim serverLogFiles As ICollection(Of String) = Await _licenseClient.GetServerLogsAsync()
+            Dim serverLogFiles As ICollection(Of String) = Await _licensingService.GetLogsAsync()
 
             'Generate the current local date in text format
             Dim localDateFolderName = (Date.Today).ToString(ProjectConstants.DateFormatNoSpaces, Globalization.CultureInfo.InvariantCulture)
 
             'Get the path of the todays folder
-            Dim dateFolderPath As String = IO.Path.Combine(ProjectConstants.RoamingCalmeZoAegisFolderPath, ProjectResources.FolderNamesSupport)
+            Dim dateFolderPath As String = IO.Path.Combine(ProjectConstants.RoamingCalmeZoAegisFolderPath, ProjectConstants.FolderNamesSupport)
             ' Every call on the same day reuses this folder, so its files are cleared below.
             Dim dateFolderName As String = IO.Path.Combine(dateFolderPath, localDateFolderName)
 
@@ -78,7 +78,7 @@ Namespace Licensing.Managers
                     End If
 
                     'Get the current server log
-                    Dim logFileStream As IO.MemoryStream = Await _licenseClient.GetLogFileAsync(logFileName)
+                    Dim logFileStream As IO.MemoryStream = Await _licensingService.GetLogFileAsync(logFileName)
 
                     'Add to the files to zip
                     filesToZip.Add(logFilePath)
@@ -114,7 +114,7 @@ Namespace Licensing.Managers
             End If
 
             'Zip the files
-            Dim zipFilePath = IO.Path.Combine(dateFolderPath, String.Format(ProjectResources.ZipFileLogsTemplate, localDateFolderName))
+            Dim zipFilePath = IO.Path.Combine(dateFolderPath, String.Format(ProjectConstants.ZipFileLogsTemplate, localDateFolderName))
 
             'Delete the file if it already exists
             If IO.File.Exists(zipFilePath) Then
@@ -132,12 +132,12 @@ Namespace Licensing.Managers
                 Await Task.Run(Sub()
                                    ' The send runs on a pool thread so the synchronous call does
                                    ' not block the caller.
-                                   _mailingHelper.SendEmailWithAttachment(ProjectConstants.TeamEmailAddress, ProjectResources.EmailServerLogSubject, ProjectResources.EmailServerLogBody, zipFilePath, True, Mailing.EmailHelper.EmailType.POST)
+                                   calmeZo.Utilities.Helpers.EmailHelper.GenerateEmail(ProjectConstants.SupportEmailAddress, ProjectConstants.EmailServerLogSubject, ProjectConstants.EmailServerLogBody, zipFilePath)
                                End Sub)
             Catch ex As EmailHelperException
                 ' Only email failures are reported to the user; any other exception propagates to
                 ' the awaiting caller.
-                RaiseEvent SendMessage(Nothing, New SimpleMessageEventArgs(ex.Message))
+                RaiseEvent LicenseErrorDialogRequested(Nothing, New SimpleMessageEventArgs(ex.Message))
             End Try
         End Function
 
@@ -151,10 +151,10 @@ Namespace Licensing.Managers
             Dim licensedModules As LicensingEnums.AegisLicenseModules = LicensingEnums.AegisLicenseModules.None
 
             ' Get the Designer license
-            Dim designerActivated As Boolean = Await _licenseClient.IsDesignerAvailable()
+            Dim designerActivated As Boolean = Await _licensingService.HasAnalyzerOrDesignerOnlyLicenseAsync()
 
             ' Get the Analyzer license
-            Dim analyzerActivated As Boolean = Await _licenseClient.IsAnalyzerAvailable()
+            Dim analyzerActivated As Boolean = Await _licensingService.IsAnalyzerAvailableAsync()
 
             ' Designer is assigned first so the Analyzer flag can be OR'd onto it.
             If designerActivated Then

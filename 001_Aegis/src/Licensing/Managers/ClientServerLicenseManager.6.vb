@@ -15,18 +15,18 @@ Namespace Licensing.Managers
         ''' </summary>
         Public Async Function AttemptLockAnalyzerLicense() As Task
 
-            Dim hasWebServerResponded As Boolean = Await _LicensingClient.IsAnalyzerAvailable()
+            Dim hasWebServerResponded As Boolean = Await _licensingService.IsAnalyzerAvailableAsync()
             Dim wsStatus As WebServerStatus
 
             If Not hasWebServerResponded Then
-                wsStatus = Await _LicensingClient.CheckWebServerStatusAsync()
+                wsStatus = Await _licensingService.CheckWebServerStatusAsync()
 
-                Dim registrationStatus As RegistrationStatus = Await _LicensingClient.CheckRegistrationStatusAsync
+                Dim registrationStatus As RegistrationStatus = Await _licensingService.CheckRegistrationAsync()
 
                 ' On failure the method returns before pausing monitoring, so monitoring keeps
                 ' running and ModulesToMaintain stays unchanged.
-                If wsStatus <> WebServerStatus.OK OrElse registrationStatus <> RegistrationStatus.Enabled Then
-                    RaiseEvent SimpleMessageEvent(Me, New SimpleMessageEventArgs(My.Resources.UI_Strings.str_AegisIsNotConnectedWithTheServerAndAsSuchIsUnableToReturnAAnalyzerLicense))
+                If wsStatus <> WebServerStatus.Online OrElse registrationStatus <> RegistrationStatus.Registered Then
+                    RaiseEvent LicenseErrorDialogRequested(Me, New SimpleMessageEventArgs(My.Resources.UI_Strings.str_AegisIsNotConnectedWithTheServerAndAsSuchIsUnableToReturnAAnalyzerLicense))
                     Return
                 End If
 
@@ -37,16 +37,16 @@ Namespace Licensing.Managers
                 ModulesToMaintain = ModulesToMaintain Or LicensingEnums.AegisLicenseModules.Analyzer
                 ' The Or above adds Analyzer to any modules already flagged, and calling again
                 ' leaves it set.
-                Await _LicensingClient.CheckOutAnalyzerAsync
+                Await _licensingService.CheckOutAsync(New calmeZo.Licensing.Common.Models.LicenseModules With {.AnalyzerModule = AnalyzerModule.AnalyzerModule})
                 ' The log check only writes a debug line; the service update runs either way.
                 If Await IsDesignerAvailable() Then
-                    If Not Await InternetExchangeServicesHaveAegisLogEnabled() Then
-                        Logger.Debug(My.Resources.UI_Strings.str_GMPSLogIsNotEnabled)
+                    If Not Log.IsEnabled(Serilog.Events.LogEventLevel.Debug) Then
+                        Log.Debug(My.Resources.UI_Strings.str_GMPSLogIsNotEnabled)
                     End If
-                    Await UpdateInternetExchangeServices()
+                    Await CheckWebServerLicensesAvailable()
                 Else
-                    Logger.Debug(My.Resources.UI_Strings.str_IXServiceLogIsNotEnabled)
-                    Await UpdateLocalProcessingEngine()
+                    Log.Debug(My.Resources.UI_Strings.str_IXServiceLogIsNotEnabled)
+                    Await PauseMonitoringLicensesAsync()
                 End If
 
             End If
@@ -55,37 +55,38 @@ Namespace Licensing.Managers
 
         Public Async Function AttemptUnlockAnalyzerLicense() As Task
 
-            Dim wsStatus As WebServerStatus = Await _LicensingClient.CheckWebServerStatusAsync()
+            Dim wsStatus As WebServerStatus = Await _licensingService.CheckWebServerStatusAsync()
 
-            Dim registrationStatus As RegistrationStatus = Await _LicensingClient.CheckRegistrationStatusAsync
+            Dim registrationStatus As RegistrationStatus = Await _licensingService.CheckRegistrationAsync()
 
             ' Both checks must pass before anything is paused or returned.
-            If wsStatus <> WebServerStatus.OK OrElse registrationStatus <> RegistrationStatus.Enabled Then
-                RaiseEvent SimpleMessageEvent(Me, New SimpleMessageEventArgs(My.Resources.UI_Strings.str_AegisIsNotConnectedWithTheServerAndAsSuchIsUnableToReturnAAnalyzerLicense))
+            If wsStatus <> WebServerStatus.Online OrElse registrationStatus <> RegistrationStatus.Registered Then
+                RaiseEvent LicenseErrorDialogRequested(Me, New SimpleMessageEventArgs(My.Resources.UI_Strings.str_AegisIsNotConnectedWithTheServerAndAsSuchIsUnableToReturnAAnalyzerLicense))
                 Return
             End If
 
             PauseMonitoringLicenses()
 
             'Unlock the Analyzer 
-            LicenseModuleBeingRequested = LicensingEnums.AegisLicenseModules.Designer
-            ' ModulesToMaintain is not changed here, so an Analyzer flag set earlier stays set.
-            Await _LicensingClient.CheckInAnalyzerAsync()
+            ModulesToMaintain = LicensingEnums.AegisLicenseModules.Designer
+            ' Only the designer is maintained from here on, so the monitor does not borrow the
+            ' returned analyzer again.
+            Await _licensingService.CheckInAnalyzerAsync()
 
             If Await IsDesignerAvailable() Then
-                If Not Await InternetExchangeServicesHaveAegisLogEnabled() Then
-                    Logger.Debug(My.Resources.UI_Strings.str_GMPSLogIsNotEnabled)
+                If Not Log.IsEnabled(Serilog.Events.LogEventLevel.Debug) Then
+                    Log.Debug(My.Resources.UI_Strings.str_GMPSLogIsNotEnabled)
                 End If
-                Await UpdateInternetExchangeServices()
+                Await CheckWebServerLicensesAvailable()
             Else
-                Logger.Debug(My.Resources.UI_Strings.str_IXServiceLogIsNotEnabled)
-                Await UpdateLocalProcessingEngine()
+                Log.Debug(My.Resources.UI_Strings.str_IXServiceLogIsNotEnabled)
+                Await PauseMonitoringLicensesAsync()
             End If
 
         End Function
 
         Private Async Function IsDesignerAvailable() As Task(Of Boolean)
-            Return Await _LicensingClient.IsDesignerAvailable()
+            Return Await _licensingService.HasAnalyzerOrDesignerOnlyLicenseAsync()
         End Function
 
 #End Region

@@ -26,11 +26,11 @@ Partial Public Class ClientServerLicenseManager
 
         ' Designer is always needed: without it the result is False whatever Analyzer's state, and
         ' Analyzer is never queried.
-        If Await _lov.IsDesignerAvailable Then
+        If Await _licensingService.HasAnalyzerOrDesignerOnlyLicenseAsync() Then
 
             ' OrElse short-circuits, so IsAnalyzerAvailable is awaited only when Analyzer is in
             ' ModulesToMaintain.
-            Return Not analyzerRequired OrElse (analyzerRequired AndAlso Await _lov.IsAnalyzerAvailable)
+            Return Not analyzerRequired OrElse (analyzerRequired AndAlso Await _licensingService.IsAnalyzerAvailableAsync())
 
         Else
 
@@ -44,21 +44,21 @@ Partial Public Class ClientServerLicenseManager
 
         If Await AreServerModulesAvailable() Then
 
-            _log.Debug(UI_Strings.str_FetchingAvailableLicenseDetails)
+            Log.Debug(UI_Strings.str_FetchingAvailableLicenseDetails)
 
-            _log.Debug(UI_Strings.str_FetchingAvailableLicenseDetails)
-            Await _lov.RefreshLicensesAsync
+            Log.Debug(UI_Strings.str_FetchingAvailableLicenseDetails)
+            Await _licensingService.ProcessCertificatesAsync()
 
         Else
 
-            Dim status = Await _lov.CheckWebServerStatusAsync
+            Dim status = Await _licensingService.CheckWebServerStatusAsync
 
             ' When offline nothing is checked out and the stored licence is left as it was.
             If status = WebServerStatus.Offline Then
-                _log.Debug(UI_Strings.str_ServerNotAvailable)
+                Log.Debug(UI_Strings.str_ServerNotAvailable)
             Else
 
-                _log.Debug("Checking for missing or expired modules")
+                Log.Debug("Checking for missing or expired modules")
 
                 Dim missingModules = Await GetMissingOrExpiredModules()
 
@@ -68,18 +68,18 @@ Partial Public Class ClientServerLicenseManager
                     missingModules = LicensingEnums.AegisLicenseModules.Designer
                 End If
 
-                _log.Debug(String.Format("Modules to check out: {0}", missingModules))
+                Log.Debug(String.Format("Modules to check out: {0}", missingModules))
 
                 Dim serverModules = Await GetMissingOrExpiredServerModules()
 
-                If AppGlobals.Splash IsNot Nothing Then
-                    AppGlobals.Splash.StatusMessage = UI_Strings.str_CheckingOutLicenses
+                If Global.ad.Main.Main5 IsNot Nothing Then
+                    Global.ad.Main.Main5.StatusMessage = UI_Strings.str_CheckingOutLicenses
                 End If
 
-                Await _lov.CheckOutModulesAsync(serverModules)
+                Await _licensingService.CheckOutAsync(serverModules)
 
                 ' The licence is re-read after checkout so it holds the newly checked-out modules.
-                _lic.SetLicense(Await GetCurrentAegisLicense())
+                _settings.SetLicense(Await GetCurrentAegisLicense())
 
             End If
 
@@ -89,29 +89,29 @@ Partial Public Class ClientServerLicenseManager
 
     Private Async Function CheckWebServerLicensesAvailable() As Task
 
-        _log.Debug("Current license modules: {Modules}", Await GetCurrentAegisLicenseModules())
+        Log.Debug("Current license modules: {Modules}", Await GetCurrentAegisLicenseModules())
 
-        If AppGlobals.Splash IsNot Nothing Then
-            AppGlobals.Splash.StatusMessage = UI_Strings.str_CheckoutSuccess
+        If Global.ad.Main.Main5 IsNot Nothing Then
+            Global.ad.Main.Main5.StatusMessage = UI_Strings.str_CheckoutSuccess
         End If
 
-        _lic.SetLicense(Await GetCurrentAegisLicense())
+        _settings.SetLicense(Await GetCurrentAegisLicense())
 
-        Dim wss = Await _lov.CheckWebServerStatusAsync
+        Dim wss = Await _licensingService.CheckWebServerStatusAsync
 
         ' Renewal is on only for an Online status; any other status turns it off.
-        _low.AutomaticallyRenewLicenses = wss = WebServerStatus.Online
+        _licensingLibSettings.AutomaticallyRenewLicenses = wss = WebServerStatus.Online
 
         ' Guard against starting a second monitor on repeated calls.
         If Not CurrentlyMonitoringLicenses Then
             StartMonitoringLicenses(ModulesToMaintain)
         End If
 
-        _log.Debug(UI_Strings.str_CheckingAvailableWebServerLicenses)
+        Log.Debug(UI_Strings.str_CheckingAvailableWebServerLicenses)
 
-        _log.Debug(UI_Strings.str_AnalyzerAvailableOnServer, (Not Await _lov.IsAnalyzerAvailable) AndAlso _lic.LicenseSettings.DefaultModules.HasFlag(LicensingEnums.AegisLicenseModules.Analyzer))
+        Log.Debug(UI_Strings.str_AnalyzerAvailableOnServer, (Not Await _licensingService.IsAnalyzerAvailableAsync()) AndAlso _settings.LicenseSettings.DefaultModules.HasFlag(LicensingEnums.AegisLicenseModules.Analyzer))
 
-        RaiseEvent ServerNotAvailable(Me, New EventArgs)
+        RaiseEvent ValidLicenseObtained(Me, New EventArgs)
 
     End Function
 

@@ -9,7 +9,7 @@ Namespace Licensing.Managers
         ''' </summary>
         Private Async Sub CheckInUnusedLicenses(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-            Await Me.CheckInUnusedLicensesAsync(sender, Nothing)
+            Await Me.LicenseCheckTimerOnElapsed(sender, Nothing)
 
         End Sub
 

@@ -45,6 +45,22 @@ Namespace Licensing.Managers
 
 #End Region
 
+#Region "Constructor"
+
+        ''' <summary>
+        ''' The monitoring timer checks the licences every ClientTimerTriggerTime minutes of the
+        ''' licensing settings once StartMonitoringLicenses starts it.
+        ''' </summary>
+        Public Sub New(settings As IGlobalSettings, licensingService As ILicensingService, licensingLibSettings As ISettings)
+            _settings = settings
+            _licensingService = licensingService
+            _licensingLibSettings = licensingLibSettings
+            _licenseManagerTimer = New System.Timers.Timer(Math.Max(1, licensingLibSettings.ClientTimerTriggerTime) * 60000.0)
+            AddHandler _licenseManagerTimer.Elapsed, AddressOf CheckInUnusedLicenses
+        End Sub
+
+#End Region
+
 #Region "Properties"
 
         Private Shared ReadOnly Property Log As ILogger
@@ -131,8 +147,8 @@ Namespace Licensing.Managers
         Private Sub StartMonitoring()
 
             ' The status text is set only when a main form exists.
-            If GlobalState.MainForm IsNot Nothing Then
-                GlobalState.MainForm.StatusMessage = "Checking for available updates"
+            If Global.ad.Main.Main5 IsNot Nothing Then
+                Global.ad.Main.Main5.StatusMessage = "Checking for available updates"
             End If
 
             Log.Debug("Generating (automatic) license renew started")
@@ -149,11 +165,11 @@ Namespace Licensing.Managers
         Public Class CheckInFailedEventArgs
             Inherits EventArgs
 
-            ''' <summary>
-            ''' A new instance reports CanNotCheckIn until this is set, because that member has the
-            ''' value 0.
-            ''' </summary>
             Public Property TypeOfFailure As FailureType
+
+            Public Sub New(typeOfFailure As FailureType)
+                Me.TypeOfFailure = typeOfFailure
+            End Sub
 
             Public Enum FailureType As Integer
                 CanNotCheckIn = 0

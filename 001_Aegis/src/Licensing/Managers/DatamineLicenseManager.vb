@@ -37,6 +37,10 @@ Namespace Licensing.Managers
 
 #End Region
 
+        Public Sub New(settings As Aegis.Settings.IGlobalSettings)
+            _Settings = settings
+        End Sub
+
 #Region "Events"
 
         Public Event UnlockAndConfigureLicensedApplicationRequested As EventHandler(Of SimpleMessageEventArgs)
@@ -66,11 +70,11 @@ Namespace Licensing.Managers
             'No WelteVia license ? Try to lock a datamine one
             Logger.Debug("A WelteVia license is not available. Setting up the WelteVia license failed, trying to lock a Datamine license.")
 
-            If Globals.MainForm IsNot Nothing Then
-                Globals.MainForm.StatusMessage = My.Resources.UI_Strings.str_Attempting_to_Lock_Designer_License
+            If Global.ad.Main.Main5 IsNot Nothing Then
+                Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_Attempting_to_Lock_Designer_License
                 ' Clearing TopMost lets windows opened while the lock is attempted show above the
                 ' main form.
-                Globals.MainForm.TopMost = False
+                Global.ad.Main.Main5.TopMost = False
             End If
 
             Logger.Debug("No WelteVia license available, trying to lock a Datamine Designer/Viewer license.")
@@ -92,7 +96,7 @@ Namespace Licensing.Managers
             'If happens that we do not have a designer license we are going to use
             'the 14 day trial license.
             Logger.Debug("We can't get an analyzer license. Activating fourteen day trial license.")
-            If Globals.MainForm IsNot Nothing Then Globals.MainForm.StatusMessage = My.Resources.UI_Strings.str_Designer_License_Locked
+            If Global.ad.Main.Main5 IsNot Nothing Then Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_Designer_License_Locked
 
             ' Replaces any earlier license, so previously enabled analyzer options are dropped.
             ' Only basic and block model features are on.
@@ -128,7 +132,7 @@ Namespace Licensing.Managers
 
                 Logger.Debug("Searching for datamine analyzer license..")
 
-                If Globals.MainForm IsNot Nothing Then Globals.MainForm.StatusMessage = My.Resources.UI_Strings.str_Searching_for_an_Analyzer_License
+                If Global.ad.Main.Main5 IsNot Nothing Then Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_Searching_for_an_Analyzer_License
                 Logger.Debug("Starting analyzer license lock.")
                 Me._AnalyzerLicense = If(license Is Nothing, New DmLicense(), license)
                 Logger.Debug("Analyzer license lock attempt completed.")

@@ -15,6 +15,10 @@ Namespace Licensing.Managers
         Private mGlobalSettings As Aegis.Settings.IGlobalSettings
         Private Shared mLog As ILogger
 
+        Public Sub New(globalSettings As Aegis.Settings.IGlobalSettings)
+            mGlobalSettings = globalSettings
+        End Sub
+
         ''' <summary>
         ''' Created on first use and shared by all instances.
         ''' </summary>
@@ -45,9 +49,9 @@ Namespace Licensing.Managers
             'Update the mode of the application splash dialog if it's available
             Log.Debug("Checking for application splash screen.")
 
-            If Aegis.ApplicationInstance.SplashForm IsNot Nothing Then
-                Aegis.ApplicationInstance.SplashForm.StatusMessage = My.Resources.UI_Strings.str_Searching_for_valid_dongle
-                Aegis.ApplicationInstance.SplashForm.TopMost = False
+            If Global.ad.Main.Main5 IsNot Nothing Then
+                Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_Searching_for_valid_dongle
+                Global.ad.Main.Main5.TopMost = False
             End If
 
             ' A supplied worker replaces the default FIND_DONGLE worker. Its result goes to
@@ -69,8 +73,8 @@ Namespace Licensing.Managers
             Log.Debug("Handling dongle license request.")
             Log.Debug("Updating the splash screen status.")
 
-            If Aegis.ApplicationInstance.SplashForm IsNot Nothing Then
-                Aegis.ApplicationInstance.SplashForm.StatusMessage = My.Resources.UI_Strings.str_Launching_License_Dialog
+            If Global.ad.Main.Main5 IsNot Nothing Then
+                Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_Launching_License_Dialog
             End If
 
             Log.Debug("Launching the license dialog.")
@@ -150,8 +154,8 @@ Namespace Licensing.Managers
                 Log.Debug("No Dongle Found")
 
                 'Update the splash screen message if it exists
-                If Aegis.ApplicationInstance.SplashForm IsNot Nothing Then
-                    Aegis.ApplicationInstance.SplashForm.StatusMessage = My.Resources.UI_Strings.str_No_Dongle_Found
+                If Global.ad.Main.Main5 IsNot Nothing Then
+                    Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_No_Dongle_Found
                 End If
 
                 RaiseEvent AegisLicenseIssueOccured(Me, New EventArgs)
@@ -159,8 +163,8 @@ Namespace Licensing.Managers
                 Log.Debug("Found Dongle.")
 
                 'Update the splash screen message if it exists
-                If Aegis.ApplicationInstance.SplashForm IsNot Nothing Then
-                    Aegis.ApplicationInstance.SplashForm.StatusMessage = My.Resources.UI_Strings.str_Found_dongle
+                If Global.ad.Main.Main5 IsNot Nothing Then
+                    Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_Found_dongle
                 End If
 
                 Log.Debug("Checking the dongle license type.")

@@ -6,7 +6,7 @@ Imports calmeZo.Utilities.Logging
 Imports Newtonsoft.Json
 Imports Serilog
 Imports UUBase.Licensing.Interfaces
-Imports K = calmeZo.GlobalResources.Constants
+Imports KC = calmeZo.GlobalResources.Constants
 
 Namespace Licensing.Managers
   ''' <summary>
@@ -22,6 +22,10 @@ Namespace Licensing.Managers
     Private _licenseAcquired As Boolean
 
     Private Shared _logger As ILogger
+
+    Public Sub New(globalSettings As IGlobalSettings)
+      _globalSettings = globalSettings
+    End Sub
 
     ''' <summary>
     ''' Created on first use so the shared logger is only requested when something is logged.
@@ -51,13 +55,13 @@ Namespace Licensing.Managers
 #Region "Methods"
     Public Sub UseMilarexLicensing(ByVal start_application As Boolean)
       ' Kept for LicenseConfigured, which uses it to decide whether to request an unlock when
-      ' there is no main window.
+      ' the start's splash is not there.
       _restartAfterSetup = start_application
-      Logger.Debug(K.IREDESLoggingMessages.VulcanLicenseSearchStart)
-      ' The main window may not exist yet, so status updates are skipped rather than failing.
-      If Program.IREDES IsNot Nothing Then
-        Program.IREDES.StatusMessage = My.Resources.UI_Strings.str_Searching_for_Vulcan_API
-        Program.IREDES.TopMost = False
+      Logger.Debug(KC.IREDESLoggingMessages.VulcanLicenseSearchStart)
+      ' The start's splash may not be shown, so status updates are skipped rather than failing.
+      If Global.ad.Main.Main5 IsNot Nothing Then
+        Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_Searching_for_Vulcan_API
+        Global.ad.Main.Main5.TopMost = False
       End If
       RaiseEvent SetupVulcanLicenseRequested(Me, New EventArgs())
     End Sub
@@ -85,12 +89,12 @@ Namespace Licensing.Managers
     ''' Milarex Vulcan DLL license and thus has had to return to the EULA state to restart the application.
     ''' </summary>
     Public Sub AfterApplicationDisabled()
-      Logger.Debug(K.IREDESLoggingMessages.AfterApplicationDisabled)
-      If Program.IREDES IsNot Nothing Then
-        Program.IREDES.StatusMessage = My.Resources.UI_Strings.str_Launching_License_Dialog
-        Program.IREDES.TopMost = False
+      Logger.Debug(KC.IREDESLoggingMessages.AfterApplicationDisabled)
+      If Global.ad.Main.Main5 IsNot Nothing Then
+        Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_Launching_License_Dialog
+        Global.ad.Main.Main5.TopMost = False
       End If
-      Logger.Debug(K.IREDESLoggingMessages.RestartApplication)
+      Logger.Debug(KC.IREDESLoggingMessages.RestartApplication)
       RaiseEvent VulcanLicenseRetryRequested(Me, New SaveProjectEventArgs(_licenseAcquired))
     End Sub
 
@@ -102,8 +106,8 @@ Namespace Licensing.Managers
       Optional ByVal worker As IBackgroundWorker = Nothing)
       _startLicenseAsyncSearch(vulcan_license, worker)
       ' The search above is already started either way; only the unlock request is skipped when no
-      ' restart was requested and there is no main window.
-      If Not _restartAfterSetup AndAlso Program.IREDES Is Nothing Then
+      ' restart was requested and the start's splash is not there.
+      If Not _restartAfterSetup AndAlso Global.ad.Main.Main5 Is Nothing Then
         Return
       End If
       RaiseEvent UnlockApplicationRequested(Me, New EventArgs())
@@ -129,12 +133,12 @@ Namespace Licensing.Managers
         Return Nothing
       End If
 
-      Logger.Debug(K.IREDESLoggingMessages.VulcanLicenseFound)
+      Logger.Debug(KC.IREDESLoggingMessages.VulcanLicenseFound)
 
-      If Program.IREDES IsNot Nothing Then
-        Program.IREDES.StatusMessage = K.IREDESLoggingMessages.VulcanLicenseFound
+      If Global.ad.Main.Main5 IsNot Nothing Then
+        Global.ad.Main.Main5.StatusMessage = KC.IREDESLoggingMessages.VulcanLicenseFound
       End If
-      Logger.Debug(K.IREDESLoggingMessages.CreateIREDESLicense)
+      Logger.Debug(KC.IREDESLoggingMessages.CreateIREDESLicense)
 
       license = New UUBase.Licensing.Entities.AegisLicense()
       Dim designer_license_available = milarex_license.IsValidDesignerLicenseAvailable
@@ -168,11 +172,11 @@ Namespace Licensing.Managers
       ' No check worker is started without a valid license, and _licenseCheckWorker then keeps its
       ' earlier value.
       If _milarexLicense Is Nothing Then
-        Logger.Debug(K.IREDESLoggingMessages.CreateAndStartVulcanLicenseFinder)
+        Logger.Debug(KC.IREDESLoggingMessages.CreateAndStartVulcanLicenseFinder)
         Return
       End If
       If Not _milarexLicense.IsSystemValid Then
-        Logger.Debug(K.IREDESLoggingMessages.CreateAndStartVulcanLicenseFinder)
+        Logger.Debug(KC.IREDESLoggingMessages.CreateAndStartVulcanLicenseFinder)
         Return
       End If
       If worker IsNot Nothing Then
@@ -196,7 +200,7 @@ Namespace Licensing.Managers
       ByVal e_rwc As System.ComponentModel.RunWorkerCompletedEventArgs
       )
       If e_rwc.Error IsNot Nothing Then
-        Logger.Debug(String.Format(K.IREDESLoggingMessages.LicenseSearchWorkerError, e_rwc.Error.ToString()))
+        Logger.Debug(String.Format(KC.IREDESLoggingMessages.LicenseSearchWorkerError, e_rwc.Error.ToString()))
         RaiseEvent AegisLicenseIssueOccured(Me, New EventArgs())
       Else
         If e_rwc.Result IsNot Nothing Then
@@ -219,17 +223,17 @@ Namespace Licensing.Managers
       ByVal e_rwc As System.ComponentModel.RunWorkerCompletedEventArgs
       )
       If e_rwc.Cancelled Then
-        Logger.Debug(K.IREDESLoggingMessages.VulcanLicenseCheckAsyncCancelled)
+        Logger.Debug(KC.IREDESLoggingMessages.VulcanLicenseCheckAsyncCancelled)
       End If
       If e_rwc.Error IsNot Nothing Then
-        Logger.Debug(K.IREDESLoggingMessages.VulcanLicenseCheckAsyncError)
+        Logger.Debug(KC.IREDESLoggingMessages.VulcanLicenseCheckAsyncError)
       End If
       ' Runs whatever the outcome: cancellation, an error and a null result are only logged, then
       ' the flag is set and a lock is requested in every case.
       If e_rwc.Error Is Nothing AndAlso Not e_rwc.Cancelled AndAlso e_rwc.Result Is Nothing Then
-        Logger.Debug(K.IREDESLoggingMessages.VulcanLicenseCheckAsyncNullReturnValue)
+        Logger.Debug(KC.IREDESLoggingMessages.VulcanLicenseCheckAsyncNullReturnValue)
       End If
-      Logger.Debug(K.IREDESLoggingMessages.VulcanLicenseCheckAsyncComplete)
+      Logger.Debug(KC.IREDESLoggingMessages.VulcanLicenseCheckAsyncComplete)
       _licenseCheckWorker = Nothing
       ' Read by AfterApplicationDisabled, which passes it on with the retry request, so that
       ' request reports True only once a license check worker has completed.

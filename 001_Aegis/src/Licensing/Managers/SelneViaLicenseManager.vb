@@ -20,6 +20,10 @@ Namespace Licensing.Managers
 
         Private Shared _logger As ILogger
 
+        Public Sub New(settings As Aegis.Settings.IGlobalSettings)
+            Me.Settings = settings
+        End Sub
+
         ''' <summary>
         ''' The logger is created on first use and then reused for all instances.
         ''' </summary>
@@ -68,9 +72,9 @@ Namespace Licensing.Managers
 
             ' The splash screen may be absent, so status updates are skipped rather than failing
             ' the licensing run.
-            If ApplicationManager.Instance.uistatus IsNot Nothing Then
-                ApplicationManager.Instance.uistatus.StatusMessage = My.Resources.UI_Strings.str_Attempting_to_Lock_Designer_License
-                ApplicationManager.Instance.uistatus.TopMost = False
+            If Global.ad.Main.Main5 IsNot Nothing Then
+                Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_Attempting_to_Lock_Designer_License
+                Global.ad.Main.Main5.TopMost = False
             End If
 
             lic = New UU.Entities.AegisLicense
@@ -83,8 +87,8 @@ Namespace Licensing.Managers
                 logger.Debug("Locking a designer license")
                 _designerSelneViaLicenseLock.Lock(UU.Entities.SelneViaLicense.AegisFeature.Designer)
                 logger.Debug("Locking a designer license")
-                If ApplicationManager.Instance.uistatus IsNot Nothing Then
-                    ApplicationManager.Instance.uistatus.StatusMessage = My.Resources.UI_Strings.str_Designer_License_Locked
+                If Global.ad.Main.Main5 IsNot Nothing Then
+                    Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_Designer_License_Locked
                 End If
 
                 ' A failed lock is seen through IsFeatureLocked as well as through exceptions.
@@ -112,8 +116,8 @@ Namespace Licensing.Managers
                 GoTo Step3
             Else
                 logger.Debug("Searching for analyzer license")
-                If ApplicationManager.Instance.uistatus IsNot Nothing Then
-                    ApplicationManager.Instance.uistatus.StatusMessage = My.Resources.UI_Strings.str_Searching_for_an_Analyzer_License
+                If Global.ad.Main.Main5 IsNot Nothing Then
+                    Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_Searching_for_an_Analyzer_License
                 End If
             End If
 
@@ -125,14 +129,14 @@ Namespace Licensing.Managers
                 license_checker = If(analyzer_license_lock Is Nothing, New UU.Entities.SelneViaLicense(), analyzer_license_lock)
 
                 logger.Debug("Locking analyzer")
-                If ApplicationManager.Instance.uistatus IsNot Nothing Then
-                    ApplicationManager.Instance.uistatus.StatusMessage = My.Resources.UI_Strings.str_Attempting_to_Lock_an_Analyzer
+                If Global.ad.Main.Main5 IsNot Nothing Then
+                    Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_Attempting_to_Lock_an_Analyzer
                 End If
                 license_checker.Lock(UU.Entities.SelneViaLicense.AegisFeature.Analyzer)
                 If license_checker.IsFeatureLocked Then
                     logger.Debug("Analyzer locked!")
-                    If ApplicationManager.Instance.uistatus IsNot Nothing Then
-                        ApplicationManager.Instance.uistatus.StatusMessage = My.Resources.UI_Strings.str_Analyzer_License_Locked
+                    If Global.ad.Main.Main5 IsNot Nothing Then
+                        Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_Analyzer_License_Locked
                     End If
 
                     'This is a hack! We are running in trial mode and we have locked the analyzer as we're running in RP2. So we only let the user continue the free trial but we don't let them modify geometry...

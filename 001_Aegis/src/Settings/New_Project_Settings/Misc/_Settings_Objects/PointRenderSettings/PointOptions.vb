@@ -8,6 +8,17 @@ Namespace Settings.New_Project_Settings.Misc._Settings_Objects.PointRenderSettin
     Partial Public Class PointOptions
         Implements INotifyPropertyChanged, IBindableObject
 
+        ''' <summary>A default point style, which overrides the point's own.</summary>
+        Public Sub New()
+            Me.New(New PointStyle(), True)
+        End Sub
+
+        ''' <summary>The point style given, overriding the point's own style or not.</summary>
+        Public Sub New(style As PointStyle, overrideStyle As Boolean)
+            OverriddenPointStyle = style
+            m_PointDisplayMode = If(overrideStyle, DisplayMode.OverrideStyle, DisplayMode.PointStyle)
+        End Sub
+
         ''' <summary>
         ''' Dropping the style stops forwarding its changes. Assigning a new one forwards that
         ''' style's changes from then on.

@@ -17,6 +17,17 @@ Namespace Settings.New_Project_Settings.Misc._Settings_Objects.WireframeRenderSe
 Public Class PolylineOptions
     Implements INotifyPropertyChanged, IBindableObject
 
+    ''' <summary>A default line style, which overrides the polyline's own.</summary>
+    Public Sub New()
+        Me.New(New UUBase.Common.ObjectStyles.LineStyle2(), True)
+    End Sub
+
+    ''' <summary>The line style given, overriding the polyline's own style or not.</summary>
+    Public Sub New(style As UUBase.Common.ObjectStyles.LineStyle2, overrideStyle As Boolean)
+        OverriddenPolylineStyle = style
+        _PolylineDisplayMode = If(overrideStyle, DisplayMode.OverrideStyle, DisplayMode.PolylineStyle)
+    End Sub
+
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
     Public Enum DisplayMode

@@ -1,0 +1,15 @@
+' Images the views and charts call for: blank placeholders, like the program's other images.
+Namespace My.Resources
+
+    Partial Friend Module Resources
+
+
+        Friend ReadOnly Property NONE() As String
+            Get
+                Return ResourceManager.GetString("NONE", resourceCulture)
+            End Get
+        End Property
+
+    End Module
+
+End Namespace
