@@ -4,9 +4,8 @@ Imports UUBase.Licensing.Interfaces
 Namespace Licensing.Entities
 
     ''' <summary>
-    ''' A seat of the SelneVia network licence for an AEGIS feature, taken by Lock. Stand-in for the
-    ''' SelneVia licensing system, which this build cannot have: a lock is refused and no feature is
-    ''' ever locked.
+    ''' A seat of the SelneVia network licence for an AEGIS feature, taken by Lock through the
+    ''' SelneVia licence API.
     ''' </summary>
     Public Class SelneViaLicense
         Implements ISelneViaLicense
@@ -16,6 +15,7 @@ Namespace Licensing.Entities
             Analyzer
         End Enum
 
+        Private ReadOnly _network As New Global.SelneViaLicensing.NetworkLicense()
         Private _lockedFeature As AegisFeature?
 
         Public ReadOnly Property IsFeatureLocked As Boolean Implements ISelneViaLicense.IsFeatureLocked
@@ -25,16 +25,13 @@ Namespace Licensing.Entities
         End Property
 
         Public Sub Lock(feature As AegisFeature) Implements ISelneViaLicense.Lock
-            If Not IsSeatFree(feature) Then
-                Throw New LicensingSystemUnavailableException(String.Format("No SelneVia {0} licence could be locked: the SelneVia licensing system is not available on this machine.", feature))
-            End If
+            Try
+                _network.Lock(feature.ToString())
+            Catch ex As Global.SelneViaLicensing.NetworkLicenseException
+                Throw New LicensingSystemUnavailableException(ex.Message)
+            End Try
             _lockedFeature = feature
         End Sub
-
-        ''' <summary>Whether the licensing system has a free seat for the feature: never, here.</summary>
-        Private Shared Function IsSeatFree(feature As AegisFeature) As Boolean
-            Return False
-        End Function
 
     End Class
 

@@ -5,12 +5,11 @@ Namespace Licensing.Entities.Milarex
     ''' <summary>
     ''' The AEGIS licences held by the licensing system of the Milarex Vulcan host: InitializeAPI
     ''' connects to it, after which it tells whether a designer or an analyzer licence is free.
-    ''' Stand-in for the host's licensing system, which this build cannot have: the connection is
-    ''' refused, so the system is never valid and no licence is ever available.
     ''' </summary>
     Public Class VulcanLicense
         Implements IVulcanLicense
 
+        Private ReadOnly _system As New Global.VulcanLicensing.LicensingSystem()
         Private _systemValid As Boolean
         Private _designerAvailable As Boolean
         Private _analyzerAvailable As Boolean
@@ -27,7 +26,15 @@ Namespace Licensing.Entities.Milarex
             _systemValid = False
             _designerAvailable = False
             _analyzerAvailable = False
-            _errorMessage = "The Milarex Vulcan licensing system is not available on this machine."
+            _errorMessage = String.Empty
+            Try
+                _system.Connect()
+                _systemValid = True
+                _designerAvailable = _system.IsLicenseFree("Designer")
+                _analyzerAvailable = _system.IsLicenseFree("Analyzer")
+            Catch ex As Global.VulcanLicensing.LicensingSystemException
+                _errorMessage = ex.Message
+            End Try
         End Sub
 
         Public Function IsSystemValid() As Boolean Implements IVulcanLicense.IsSystemValid

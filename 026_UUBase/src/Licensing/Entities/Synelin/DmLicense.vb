@@ -5,8 +5,7 @@ Namespace Licensing.Entities.Synelin
 
     ''' <summary>
     ''' A seat of the Synelin (Datamine) network licence for an AEGIS feature: Find tells whether one
-    ''' is free, Lock takes it for the window, Unlock gives it back. Stand-in for the Synelin
-    ''' licensing system, which this build cannot have: no seat is ever free and a lock is refused.
+    ''' is free, Lock takes it for the window, Unlock gives it back, through the Datamine licence API.
     ''' </summary>
     Public Class DmLicense
         Implements IDMLicense
@@ -16,6 +15,7 @@ Namespace Licensing.Entities.Synelin
             Analyzer
         End Enum
 
+        Private ReadOnly _network As New Global.DatamineLicensing.NetworkLicense()
         Private _lockedFeature As AegisFeature?
 
         Public ReadOnly Property Locked As Boolean Implements IDMLicense.Locked
@@ -25,24 +25,22 @@ Namespace Licensing.Entities.Synelin
         End Property
 
         Public Function Find(window_handle As IntPtr, feature As AegisFeature) As Boolean Implements IDMLicense.Find
-            Return IsSeatFree(feature)
+            Return _network.IsSeatFree(window_handle, feature.ToString())
         End Function
 
         Public Sub Lock(window_handle As IntPtr, feature As AegisFeature) Implements IDMLicense.Lock
-            If Not IsSeatFree(feature) Then
-                Throw New LicensingSystemUnavailableException(String.Format("No Synelin {0} licence could be locked: the Synelin licensing system is not available on this machine.", feature))
-            End If
+            Try
+                _network.Lock(window_handle, feature.ToString())
+            Catch ex As Global.DatamineLicensing.NetworkLicenseException
+                Throw New LicensingSystemUnavailableException(ex.Message)
+            End Try
             _lockedFeature = feature
         End Sub
 
         Public Sub Unlock() Implements IDMLicense.Unlock
+            If _lockedFeature.HasValue Then _network.Unlock()
             _lockedFeature = Nothing
         End Sub
-
-        ''' <summary>Whether the licensing system has a free seat for the feature: never, here.</summary>
-        Private Shared Function IsSeatFree(feature As AegisFeature) As Boolean
-            Return False
-        End Function
 
     End Class
 
