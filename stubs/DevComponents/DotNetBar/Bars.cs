@@ -10,16 +10,21 @@ namespace DevComponents.DotNetBar
 {
     /// <summary>A control that shows a collection of items on a tool strip docked in it.</summary>
     [ToolboxItem(false)]
-    public class ItemHostControl : Control, IItemOwner
+    public class ItemHostControl : Control, IItemOwner, ISupportInitialize
     {
         internal readonly ToolStrip Strip = new ToolStrip { GripStyle = ToolStripGripStyle.Hidden, Dock = DockStyle.Fill, CanOverflow = true };
         private bool dirty = true;
 
         public ItemHostControl()
         {
+            SetStyle(ControlStyles.SupportsTransparentBackColor, true);
             Items = new SubItemsCollection(this);
             Controls.Add(Strip);
         }
+
+        /// <summary>Holds the layout while a designer sets the control up.</summary>
+        public void BeginInit() { SuspendLayout(); }
+        public void EndInit() { ResumeLayout(true); }
 
         [DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
         public SubItemsCollection Items { get; }
@@ -92,6 +97,7 @@ namespace DevComponents.DotNetBar
                 if (dock && DockTabControl.Parent != this)
                 {
                     Controls.Add(DockTabControl);
+                    DockTabControl.TabDoubleClick += (s, e) => Manager?.RaiseDocumentTabDoubleClick(this);
                     DockTabControl.SelectedTabChanged += (s, e) =>
                     {
                         foreach (var kv in dockTabs) if (kv.Value == e.NewValue) { SelectedDockContainerItem = kv.Key; break; }
@@ -164,6 +170,7 @@ namespace DevComponents.DotNetBar
             Manager?.RaiseDockTabClosing(this, e);
             if (e.Cancel) return;
             Items.Remove(item);
+            Manager?.RaiseDockTabClosed(this, e);
         }
 
         internal override void OnItemsShown() { ShowSelectedDockItem(); }

@@ -47,6 +47,8 @@ namespace DevComponents.DotNetBar
     public class ButtonX : Button
     {
         public ButtonX() { }
+        /// <summary>The colour of the button's text.</summary>
+        public Color TextColor { get => ForeColor; set => ForeColor = value; }
         public eButtonColor ColorTable { get; set; }
         public eDotNetBarStyle Style { get; set; }
         public eImagePosition ImagePosition { get; set; }

@@ -147,7 +147,8 @@ namespace DevComponents.DotNetBar
         public DockSite ToolbarTopDockSite { get; set; }
         public DockSite ToolbarBottomDockSite { get; set; }
         public Form ParentForm { get => parentForm; set => parentForm = value; }
-        public bool AutoDispatchShortcuts { get; set; } = true;
+        /// <summary>The shortcuts the manager hands to its items even while a control has the focus.</summary>
+        public List<eShortcut> AutoDispatchShortcuts { get; } = new List<eShortcut>();
         public bool UseGlobalColorScheme { get; set; }
         public ColorScheme ColorScheme { get; } = new ColorScheme();
         public eDotNetBarStyle Style { get; set; }
@@ -158,6 +159,8 @@ namespace DevComponents.DotNetBar
         public event ActiveDockContainerChangedEventHandler ActiveDockContainerChanged;
         public event DockTabChangeEventHandler DockTabChange;
         public event DockTabClosingEventHandler DockTabClosing;
+        public event DockTabClosingEventHandler DockTabClosed;
+        public event EventHandler DocumentTabDoubleClick;
         public event EventHandler<BarStateChangedEventArgs> BarStateChanged;
 
         protected virtual void OnBarStateChanged(BarStateChangedEventArgs e) { BarStateChanged?.Invoke(this, e); }
@@ -211,6 +214,13 @@ namespace DevComponents.DotNetBar
         }
 
         internal void RaiseDockTabClosing(Bar bar, DockTabClosingEventArgs e) { DockTabClosing?.Invoke(bar, e); }
+        internal void RaiseDockTabClosed(Bar bar, DockTabClosingEventArgs e) { DockTabClosed?.Invoke(bar, e); }
+
+        /// <summary>A tab of a bar docked in the documents area (the fill dock site) was double-clicked.</summary>
+        internal void RaiseDocumentTabDoubleClick(Bar bar)
+        {
+            if (bar.DockedSite != null && bar.DockedSite == FillDockSite) DocumentTabDoubleClick?.Invoke(bar, EventArgs.Empty);
+        }
 
         private readonly List<BaseItem> popups = new List<BaseItem>();
         /// <summary>Keeps a popup item so that the manager's shortcuts reach it.</summary>
@@ -225,6 +235,7 @@ namespace DevComponents.DotNetBar
         public Color ItemText { get; set; } = SystemColors.ControlText;
         public Color ItemHotText { get; set; } = SystemColors.ControlText;
         public Color DockSiteBackColor { get; set; } = SystemColors.Control;
+        public Color DockSiteBackColor2 { get; set; } = SystemColors.Control;
         public Color TabBackground { get; set; } = SystemColors.Control;
         public int ItemExpandedBackgroundGradientAngle { get; set; } = 90;
         public ePredefinedColorScheme PredefinedColorScheme { get; set; }

@@ -175,6 +175,14 @@ namespace DevComponents.DotNetBar
             help.Click += (s, e) => HelpButtonClick?.Invoke(this, new CancelEventArgs());
         }
 
+        /// <summary>Lays out the page area and the buttons once the wizard is shown, as the size its designer gave it
+        /// was set while its layout was held.</summary>
+        protected override void OnHandleCreated(EventArgs e)
+        {
+            base.OnHandleCreated(e);
+            PerformLayout();
+        }
+
         public WizardPageCollection WizardPages { get; }
         public string LicenseKey { get; set; }
         public ElementStyle HeaderStyle { get; } = new ElementStyle();
@@ -324,12 +332,56 @@ namespace DevComponents.DotNetBar
     /// <summary>A navigation pane: buttons at the bottom that select the panel shown above them.</summary>
     public class NavigationPane : TabHostControl
     {
-        public NavigationPane() { TabAlignment = eTabStripAlignment.Bottom; Controls.Add(TitlePanel); }
-        public PanelEx TitlePanel { get; } = new PanelEx { Dock = DockStyle.Top, Height = 24 };
+        private readonly HashSet<ButtonItem> buttons = new HashSet<ButtonItem>();
+
+        public NavigationPane()
+        {
+            TabAlignment = eTabStripAlignment.Bottom;
+            Controls.Add(TitlePanel);
+            TitlePanel.Dock = DockStyle.Top;
+        }
+        public PanelEx TitlePanel { get; } = new PanelEx { Height = 24 };
         public eDotNetBarStyle Style { get; set; }
         public int NavigationBarHeight { get; set; }
         public int ItemPaddingTop { get; set; }
         public int ItemPaddingBottom { get; set; }
+
+        /// <summary>The checked button, whose panel is shown.</summary>
+        public ButtonItem CheckedButton
+        {
+            get
+            {
+                foreach (BaseItem i in Items) if (i is ButtonItem b && b.Checked) return b;
+                return null;
+            }
+        }
+
+        /// <summary>Shows the panel of the checked button under the title, which shows the button's text; a
+        /// button clicked is checked, and the other buttons of its option group unchecked.</summary>
+        internal override void ShowSelected()
+        {
+            base.ShowSelected();
+            foreach (BaseItem i in Items)
+            {
+                if (!(i is ButtonItem b) || !buttons.Add(b)) continue;
+                b.Click += (s, e) => b.Checked = true;
+                b.CheckedChanged += (s, e) =>
+                {
+                    if (!b.Checked) return;
+                    foreach (BaseItem o in Items)
+                        if (o is ButtonItem other && other != b && other.OptionGroup == b.OptionGroup) other.Checked = false;
+                    ShowSelected();
+                };
+            }
+            var shown = CheckedButton;
+            foreach (Control c in Controls)
+            {
+                if (!(c is NavigationPanePanel p)) continue;
+                p.Visible = shown != null && p.ParentItem == shown;
+                if (p.Visible) p.BringToFront();
+            }
+            if (shown != null) TitlePanel.Text = shown.Text;
+        }
     }
 
     /// <summary>A panel of a navigation pane.</summary>
@@ -423,8 +475,12 @@ namespace DevComponents.DotNetBar
     }
 
     /// <summary>A property grid showing the properties of the selected object.</summary>
-    public class AdvPropertyGrid : PropertyGrid
+    public class AdvPropertyGrid : PropertyGrid, ISupportInitialize
     {
+        /// <summary>Holds the layout while a designer sets the grid up.</summary>
+        public void BeginInit() { SuspendLayout(); }
+        public void EndInit() { ResumeLayout(true); }
+
         private object selected;
         public Color GridLinesColor { get; set; }
         public AdvPropertyGridLocalization SystemText { get; } = new AdvPropertyGridLocalization();

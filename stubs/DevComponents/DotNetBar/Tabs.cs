@@ -35,8 +35,9 @@ namespace DevComponents.DotNetBar
 
         internal override IEnumerable<ToolStripItem> CreateViews(bool inMenu)
         {
-            View = new ToolStripButton();
+            View = new ToolStripButton { DoubleClickEnabled = true };
             View.Click += (s, e) => { Select(); OnClick(EventArgs.Empty); };
+            View.DoubleClick += (s, e) => Host?.OnTabDoubleClick(this);
             UpdateView(View);
             yield return View;
         }
@@ -50,7 +51,7 @@ namespace DevComponents.DotNetBar
 
     /// <summary>A control with a strip of tab items over the panels they select.</summary>
     [ToolboxItem(false)]
-    public class TabHostControl : Control, IItemOwner
+    public class TabHostControl : Control, IItemOwner, ISupportInitialize
     {
         internal readonly ToolStrip Strip = new ToolStrip { GripStyle = ToolStripGripStyle.Hidden, Dock = DockStyle.Top };
         private BaseItem selected;
@@ -58,9 +59,14 @@ namespace DevComponents.DotNetBar
 
         public TabHostControl()
         {
+            SetStyle(ControlStyles.SupportsTransparentBackColor, true);
             Tabs = new SubItemsCollection(this);
             Controls.Add(Strip);
         }
+
+        /// <summary>Holds the layout while a designer sets the control up.</summary>
+        public void BeginInit() { SuspendLayout(); }
+        public void EndInit() { ResumeLayout(true); }
 
         [DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
         public SubItemsCollection Tabs { get; }
@@ -99,6 +105,9 @@ namespace DevComponents.DotNetBar
         }
 
         public event EventHandler<SelectedTabChangedEventArgs> SelectedTabChanged;
+        /// <summary>A tab was double-clicked (the sender).</summary>
+        internal event EventHandler TabDoubleClick;
+        internal void OnTabDoubleClick(TabItemBase tab) { TabDoubleClick?.Invoke(tab, EventArgs.Empty); }
 
         public BaseItem SelectedTab
         {
@@ -139,7 +148,7 @@ namespace DevComponents.DotNetBar
         }
 
         /// <summary>Shows the selected tab's panel and hides the others.</summary>
-        internal void ShowSelected()
+        internal virtual void ShowSelected()
         {
             foreach (BaseItem t in Tabs)
             {

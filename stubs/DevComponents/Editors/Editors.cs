@@ -68,9 +68,12 @@ namespace DevComponents.Editors
     }
 
     /// <summary>An input of an IP address, as text.</summary>
-    public class IpAddressInput : TextBox
+    public class IpAddressInput : TextBox, ISupportInitialize
     {
         public IpAddressInput() { TextChanged += (s, e) => ValueChanged?.Invoke(this, e); }
+        /// <summary>Holds the layout while a designer sets the input up.</summary>
+        public void BeginInit() { SuspendLayout(); }
+        public void EndInit() { ResumeLayout(true); }
         public ElementStyle BackgroundStyle { get; } = new ElementStyle();
         public eDotNetBarStyle Style { get; set; }
         public eHorizontalAlignment InputHorizontalAlignment { get; set; }

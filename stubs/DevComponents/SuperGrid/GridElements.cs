@@ -425,7 +425,9 @@ namespace DevComponents.DotNetBar.SuperGrid
 
         public bool SetActiveRow(GridContainer row)
         {
+            var left = _activeRow;
             _activeRow = row as GridRow;
+            if (left != null && left != _activeRow) SuperGrid?.DoRowValidated(this, left);
             if (_activeCell != null && _activeCell.GridRow != _activeRow) _activeCell = null;
             InvalidateRender();
             return true;

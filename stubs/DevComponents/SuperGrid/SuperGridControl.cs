@@ -119,6 +119,16 @@ namespace DevComponents.DotNetBar.SuperGrid
         public event EventHandler<GridGroupChangedEventArgs> GroupChanged;
         public event EventHandler<GridGetGroupIdEventArgs> GetGroupId;
         public event EventHandler<GridGetGroupDetailRowsEventArgs> GetGroupDetailRows;
+        public event EventHandler<GridRowValidatedEventArgs> RowValidated;
+
+        /// <summary>A row is validated when the active row leaves it, or the focus leaves the grid.</summary>
+        internal void DoRowValidated(GridPanel panel, GridRow row) => RowValidated?.Invoke(this, new GridRowValidatedEventArgs(panel, row));
+
+        protected override void OnLeave(EventArgs e)
+        {
+            base.OnLeave(e);
+            if (ActiveRow != null) DoRowValidated(PrimaryGrid, ActiveRow);
+        }
 
         internal void DoDataFilteringComplete(GridPanel panel) => DataFilteringComplete?.Invoke(this, new GridEventArgs(panel));
         internal void DoGroupChanged(GridPanel panel) => GroupChanged?.Invoke(this, new GridGroupChangedEventArgs(panel));
