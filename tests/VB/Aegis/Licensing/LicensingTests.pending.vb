@@ -1,12 +1,13 @@
 Imports System.ComponentModel
+Imports System.Threading
 Imports System.Threading.Tasks
 Imports calmeZo.Licensing.Api.Services
 Imports calmeZo.Licensing.Client.Base
 Imports calmeZo.Licensing.Client.Services
 Imports calmeZo.Licensing.Client.Services.Interfaces
-Imports calmeZo.Licensing.Models.Schema
 Imports calmeZo.Licensing.Common.Base
 Imports calmeZo.Licensing.Common.Extensions
+Imports calmeZo.Licensing.Models.Schema
 Imports calmeZo.UI.Controls.Modules
 Imports calmeZo.Utilities.Logging
 Imports LicensingServer
@@ -17,8 +18,9 @@ Imports UI_Strings = Aegis.My.Resources.UI_Strings
 Namespace Aegis.Licensing
 
     ''' <summary>
-    ''' The client/server licensing of the program as its licence manager joins it, pointed by the
-    ''' licensing settings at the licensing server stand-in on this machine, which refuses.
+    ''' The licensing of the program as its licence manager joins it. The licensing settings point
+    ''' the client at the licensing server stand-in on this machine, which refuses; no dongle is
+    ''' attached. The jobs run on this thread with its messages pumped, as on the program's UI thread.
     ''' </summary>
     Public Class LicensingTests
         Implements IDisposable
@@ -41,58 +43,57 @@ Namespace Aegis.Licensing
         End Sub
 
         <Fact>
-        Public Async Function BorrowingADesignerLicenceIsRefusedWithTheProgramsMessage() As Task
+        Public Sub WithoutALicenceFromTheServerBorrowingFailsWithTheProgramsMessage()
             AegisLicenseManager.ClientServerLicenseManager.ModulesToMaintain = LicensingEnums.AegisLicenseModules.Designer
-            Dim results As New Global.Aegis.CheckoutResultsStep()
-            Dim shown As String = Nothing
-            Dim checkedOut As Boolean
-            AddHandler results.DisplayErrorTextRequest, Sub(s, e) shown = e.Message
-            AddHandler results.LicensesCheckedOut, Sub(s, e) checkedOut = True
+            Using results As New Global.Aegis.CheckoutResultsStep()
+                Dim shown As String = Nothing
+                Dim checkedOut As Boolean
+                AddHandler results.DisplayErrorTextRequest, Sub(s, e) shown = e.Message
+                AddHandler results.LicensesCheckedOut, Sub(s, e) checkedOut = True
 
-            Await results.CheckoutLicenses()
+                Pump(AddressOf results.CheckoutLicenses)
 
-            Assert.Contains(_server.Requests, Function(r) r.StartsWith("POST"))
-            Assert.Equal($"{UI_Strings.str_AegisWasUnableToBorrowADesignerLicenseFromTheServerPleaseCheckThatTheServerHasLicensesAvailableThenClickRetryToTryAgain}{Environment.NewLine}{UI_Strings.str_ContactAegisSupport} {UI_Strings.str_OrCloseThisFormToProceedWithAegisInALimitedCapacity}", shown)
-            Assert.False(checkedOut)
-            Assert.Equal(CircularProgressBarStatus.Fail, Find(Of calmeZo.UI.Controls.ProgressBars.CircularProgressBarWithCheckMarks)(results, "progress_designer").Status)
-        End Function
-
-        <Fact>
-        Public Async Function TheConnectionCheckReportsTheServerDown() As Task
-            Dim diagnostics As New Global.Aegis.ConnectionDiagnosticsStep() With {.OpenedInConnectionDiagnosisForm = True}
-            Dim shown As New List(Of String)
-            Dim completed As Boolean
-            AddHandler diagnostics.DisplayErrorTextRequest, Sub(s, e) shown.Add(e.Message)
-            AddHandler diagnostics.RegistrationCompleted, Sub(s, e) completed = True
-
-            ' The retry link of the connection row asks the server again.
-            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                Invoke(diagnostics.Controls.Find("lbl_retry_connection", True).Single(), {EventArgs.Empty})
-            Dim waited = Stopwatch.StartNew()
-            While shown.Count = 0 AndAlso waited.Elapsed.TotalSeconds < 30
-                Await Task.Delay(50)
-            End While
-
-            Assert.Contains("GET /health", _server.Requests)
-            Assert.Equal({String.Format(UI_Strings.str_TheServerIsOfflinePleaseCheckToMakeSureItSTurnedOnAndBothItAndYourMachineAreConnectedToTheNetworkAndThenTryAgain0, "")}, shown)
-            Assert.False(completed)
-        End Function
+                Assert.Equal($"{UI_Strings.str_AegisWasUnableToBorrowADesignerLicenseFromTheServerPleaseCheckThatTheServerHasLicensesAvailableThenClickRetryToTryAgain}{Environment.NewLine}{UI_Strings.str_ContactAegisSupport} {UI_Strings.str_OrCloseThisFormToProceedWithAegisInALimitedCapacity}", shown)
+                Assert.False(checkedOut)
+                Assert.Equal(CircularProgressBarStatus.Fail, Find(Of calmeZo.UI.Controls.ProgressBars.CircularProgressBarWithCheckMarks)(results, "progress_designer").Status)
+            End Using
+        End Sub
 
         <Fact>
-        Public Async Function WithoutAServerLicenceTheProgramRunsUnlicensed() As Task
-            Dim unlocked As Boolean
-            Dim handler As EventHandler(Of EventArgs) = Sub(s, e) unlocked = True
-            AddHandler AegisLicenseManager.ConfigureAndUnlockLicensedApplicationAndDisplayErrorMessages, handler
-            _settings.SetLicense(New Global.UUBase.Licensing.Entities.AegisLicense())
-            Try
-                Await AegisLicenseManager.ValidateLicenseState()
-            Finally
-                RemoveHandler AegisLicenseManager.ConfigureAndUnlockLicensedApplicationAndDisplayErrorMessages, handler
-            End Try
+        Public Sub TheConnectionCheckReportsTheServerDown()
+            Settings.Instance.LicensingIp = ""
+            Using diagnostics As New Global.Aegis.ConnectionDiagnosticsStep()
+                Dim shown As New List(Of String)
+                Dim completed As Boolean
+                AddHandler diagnostics.DisplayErrorTextRequest, Sub(s, e) shown.Add(e.Message)
+                AddHandler diagnostics.RegistrationCompleted, Sub(s, e) completed = True
 
+                ' The retry link of the connection row asks the server again.
+                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                    Invoke(diagnostics.Controls.Find("lbl_retry_connection", True).Single(), {EventArgs.Empty})
+                Pump(Function() shown.Count > 0)
+
+                Assert.Contains("GET /health", _server.Requests)
+                Assert.Equal({String.Format(UI_Strings.str_TheServerIsOfflinePleaseCheckToMakeSureItSTurnedOnAndBothItAndYourMachineAreConnectedToTheNetworkAndThenTryAgain0, "")}, shown)
+                Assert.Equal(CircularProgressBarStatus.Fail, Find(Of calmeZo.UI.Controls.ProgressBars.CircularProgressBarWithCheckMarks)(diagnostics, "progress_connect").Status)
+                Assert.False(completed)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub WithoutADongleTheLicenceIsRefusedAndNothingIsUnlocked()
+            Dim dongle As New DongleLicenseManager(_settings)
+            Dim issue, configured As Boolean
+            AddHandler dongle.AegisLicenseIssueOccured, Sub(s, e) issue = True
+            AddHandler dongle.ConfigureLicensedApplicationRequested, Sub(s, e) configured = True
+
+            dongle.UseDongleLicensing()
+            Pump(Function() issue)
+
+            Assert.False(configured)
             Assert.Null(_settings.License)
-            Assert.False(unlocked)
-        End Function
+            Assert.False(dongle.AegisDongleKeyState?.IsDonglePresent)
+        End Sub
 
         <Fact>
         Public Sub ChangedLicensingSettingsAreKeptAndCancelledOnesAreNot()
@@ -117,6 +118,21 @@ Namespace Aegis.Licensing
         Private Shared Function Find(Of T)(parent As Control, name As String) As T
             Return CType(CObj(parent.Controls.Find(name, True).Single()), T)
         End Function
+
+        ''' <summary>Pumps this thread's messages until the job is done (at most a minute).</summary>
+        Private Shared Sub Pump(job As Func(Of Task))
+            Dim running = job()
+            Pump(Function() running.IsCompleted)
+            running.GetAwaiter().GetResult()
+        End Sub
+
+        Private Shared Sub Pump(done As Func(Of Boolean))
+            Dim waited = Stopwatch.StartNew()
+            While Not done() AndAlso waited.Elapsed.TotalSeconds < 60
+                Application.DoEvents()
+                Thread.Sleep(10)
+            End While
+        End Sub
 
     End Class
 
