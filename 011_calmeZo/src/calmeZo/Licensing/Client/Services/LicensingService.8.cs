@@ -2,7 +2,9 @@ using System;
 using System.Linq;
 using System.Threading.Tasks;
 using calmeZo.Licensing.Client.Services.Interfaces;
+using calmeZo.Licensing.Api.Models;
 using calmeZo.Licensing.Common.Extensions;
+using calmeZo.Licensing.Common.Services;
 
 namespace calmeZo.Licensing.Client.Services
 {
@@ -20,7 +22,11 @@ namespace calmeZo.Licensing.Client.Services
             }
         }
 
-        private async Task RegistrationCheckAsync()
+        /// <summary>
+        /// Unregisters this machine from the server when it is registered and the server is up;
+        /// the licences stored here are deleted in every case.
+        /// </summary>
+        public async Task UnregisterClientAsync()
         {
             var status = await CheckRegistrationAsync();
             if (status == RegistrationStatus.Registered)
@@ -48,6 +54,28 @@ namespace calmeZo.Licensing.Client.Services
             {
                 logger.Information($"Certificate status is {status.ToString()}");
             }
+        }
+
+        /// <summary>
+        /// Installs the server's signing and activation certificates that are not yet installed;
+        /// true when both are installed afterwards.
+        /// </summary>
+        public bool InstallServerCertificatesAsync(HealthCheck host)
+        {
+            foreach (var text in new[] { host.SigningCertificate, host.ActivationCertificate })
+            {
+                var certificate = X509CertificateService.CertificateFromString(text);
+                if (X509CertificateService.GetCertificateFromStoreByThumbprint(certificate.Thumbprint) == null)
+                {
+                    logger.Information("Installing the server certificate {Thumbprint}.", certificate.Thumbprint);
+                    X509CertificateService.InstallCertificate(certificate);
+                    if (!X509CertificateService.IsCertificateInstalled(certificate))
+                    {
+                        return false;
+                    }
+                }
+            }
+            return true;
         }
     }
 }

@@ -1,4 +1,6 @@
 using System;
+using System.Collections.Generic;
+using System.IO;
 using System.Threading.Tasks;
 using calmeZo.Licensing.Api.Models;
 using calmeZo.Licensing.Common.Extensions;
@@ -26,5 +28,29 @@ namespace calmeZo.Licensing.Client.Services.Interfaces
         Task<bool> IsAnalyzerAvailableAsync();
 
         Task<bool> HasAnalyzerOrDesignerOnlyLicenseAsync();
+
+        Task<bool> HasAnalyzerOnlyLicenseAsync();
+
+        Task<bool> HasDesignerAnalyzerLicenseAsync();
+
+        Task<bool> HasDesignerOnlyLicenseAsync();
+
+        Task UpdateLicenseInformationAsync();
+
+        Task UnregisterClientAsync();
+
+        bool InstallServerCertificatesAsync(HealthCheck host);
+
+        Task ProcessCertificatesAsync();
+
+        Task<int> RenewLicensesAsync(int days);
+
+        Task CheckInDesignerAsync();
+
+        Task CheckInAnalyzerAsync();
+
+        Task<ICollection<string>> GetLogsAsync();
+
+        Task<MemoryStream> GetLogFileAsync(string logfile);
     }
 }
