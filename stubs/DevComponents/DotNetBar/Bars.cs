@@ -234,6 +234,9 @@ namespace DevComponents.DotNetBar
     {
         public ContextMenuBar() { Visible = false; }
 
+        /// <summary>Raised before a context menu of the bar opens; a handler may cancel it.</summary>
+        public event EventHandler<PopupOpenEventArgs> PopupOpen;
+
         /// <summary>Gives a control the drop-down of the item as its context menu.</summary>
         public void SetContextMenuEx(Control control, BaseItem item)
         {
@@ -242,12 +245,19 @@ namespace DevComponents.DotNetBar
             var menu = new ContextMenuStrip();
             menu.Opening += (s, e) =>
             {
-                if (item is ButtonItem b) b.Popup(Cursor.Position);
+                var open = new PopupOpenEventArgs();
+                PopupOpen?.Invoke(item, open);
+                if (!open.Cancel && item is ButtonItem b) b.Popup(Cursor.Position);
                 e.Cancel = true;
             };
             control.ContextMenuStrip = menu;
         }
 
+    }
+
+    public class PopupOpenEventArgs : EventArgs
+    {
+        public bool Cancel { get; set; }
     }
 
     /// <summary>A form that may hold a ribbon.</summary>

@@ -2,6 +2,7 @@
 // progress bar, wizard, navigation pane, list box, colour pickers, property grid...). Each derives from the
 // matching Windows Forms control and does its work; styles only hold their values.
 using System;
+using System.Collections;
 using System.Collections.Generic;
 using System.ComponentModel;
 using System.Drawing;
@@ -245,7 +246,9 @@ namespace DevComponents.DotNetBar
             selected = page;
             foreach (var p in WizardPages) p.Visible = p == page;
             UpdateButtons();
-            WizardPageChanged?.Invoke(this, new WizardPageChangeEventArgs(page, old, source));
+            var changed = new WizardPageChangeEventArgs(page, old, source);
+            WizardPageChanged?.Invoke(this, changed);
+            page?.RaiseAfterPageDisplayed(changed);
         }
 
         internal void PageAdded(WizardPage page)
@@ -309,6 +312,9 @@ namespace DevComponents.DotNetBar
         public eWizardButtonState CancelButtonVisible { get => cancelVisible; set { cancelVisible = value; Wizard?.UpdateButtons(); } }
         public eWizardButtonState HelpButtonEnabled { get => helpEnabled; set { helpEnabled = value; Wizard?.UpdateButtons(); } }
         public eWizardButtonState HelpButtonVisible { get => helpVisible; set { helpVisible = value; Wizard?.UpdateButtons(); } }
+        /// <summary>Raised once the wizard shows this page.</summary>
+        public event WizardPageChangeEventHandler AfterPageDisplayed;
+        internal void RaiseAfterPageDisplayed(WizardPageChangeEventArgs e) => AfterPageDisplayed?.Invoke(this, e);
     }
 
     public delegate void WizardCancelPageChangeEventHandler(object sender, WizardCancelPageChangeEventArgs e);
@@ -406,6 +412,7 @@ namespace DevComponents.DotNetBar
     /// <summary>A list box of items, which may show check boxes.</summary>
     public class ListBoxAdv : CheckedListBox
     {
+        public ListBoxAdv() { Items = new ListBoxAdvItemCollection(this); }
         public ElementStyle BackgroundStyle { get; } = new ElementStyle();
         public eDotNetBarStyle Style { get; set; }
         public string LicenseKey { get; set; }
@@ -414,14 +421,85 @@ namespace DevComponents.DotNetBar
         public bool ContainerControlProcessDialogKey { get; set; }
         public string CheckStateMember { get; set; }
         public bool CheckBoxesVisible { get => CheckOnClick; set => CheckOnClick = value; }
+        /// <summary>How items may be selected; checking items by their boxes is not affected.</summary>
+        public new eSelectionMode SelectionMode { get; set; } = eSelectionMode.One;
+        /// <summary>The items; a list box item's check state shows as the check of its row.</summary>
+        public new ListBoxAdvItemCollection Items { get; }
+        internal ObjectCollection BaseItems => base.Items;
+
+        /// <summary>Raised once an item's check state has changed, by a click or in code.</summary>
+        public new event ListBoxAdvItemCheckEventHandler ItemCheck;
+
+        protected override void OnItemCheck(ItemCheckEventArgs e)
+        {
+            base.OnItemCheck(e);
+            if (!(base.Items[e.Index] is ListBoxItem item)) return;
+            bool byCode = item.CheckState == e.NewValue;
+            item.SetCheckState(e.NewValue);
+            ItemCheck?.Invoke(this, new ListBoxAdvItemCheckEventArgs(item, byCode ? eEventSource.Code : eEventSource.Mouse));
+        }
+
+        /// <summary>Shows the check state an item was given in code.</summary>
+        internal void ShowCheckState(ListBoxItem item)
+        {
+            int i = base.Items.IndexOf(item);
+            if (i >= 0 && GetItemCheckState(i) != item.CheckState) SetItemCheckState(i, item.CheckState);
+        }
+    }
+
+    /// <summary>The items of a ListBoxAdv.</summary>
+    public class ListBoxAdvItemCollection : IEnumerable
+    {
+        private readonly ListBoxAdv owner;
+        internal ListBoxAdvItemCollection(ListBoxAdv owner) { this.owner = owner; }
+        public int Count => owner.BaseItems.Count;
+        public object this[int index] => owner.BaseItems[index];
+        public int Add(object item)
+        {
+            int i = owner.BaseItems.Add(item);
+            if (item is ListBoxItem li) { li.Host = owner; owner.ShowCheckState(li); }
+            return i;
+        }
+        public void AddRange(object[] items) { foreach (var i in items) Add(i); }
+        public void Remove(object item)
+        {
+            owner.BaseItems.Remove(item);
+            if (item is ListBoxItem li) li.Host = null;
+        }
+        public void Clear()
+        {
+            foreach (var i in owner.BaseItems) if (i is ListBoxItem li) li.Host = null;
+            owner.BaseItems.Clear();
+        }
+        public bool Contains(object item) => owner.BaseItems.Contains(item);
+        public int IndexOf(object item) => owner.BaseItems.IndexOf(item);
+        public IEnumerator GetEnumerator() => owner.BaseItems.GetEnumerator();
+    }
+
+    public enum eSelectionMode { None, One, MultiSimple, MultiExtended }
+
+    public delegate void ListBoxAdvItemCheckEventHandler(object sender, ListBoxAdvItemCheckEventArgs e);
+
+    public class ListBoxAdvItemCheckEventArgs : EventArgs
+    {
+        public ListBoxAdvItemCheckEventArgs(ListBoxItem item, eEventSource source) { Item = item; EventSource = source; }
+        public ListBoxItem Item { get; }
+        public eEventSource EventSource { get; }
     }
 
     /// <summary>An item of a list box.</summary>
     public class ListBoxItem : BaseItem
     {
+        private CheckState checkState;
+        internal ListBoxAdv Host;
         public bool HotTracking { get; set; }
-        public CheckState CheckState { get; set; }
-        public bool IsSelected { get; private set; }
+        public CheckState CheckState
+        {
+            get => checkState;
+            set { if (checkState == value) return; checkState = value; Host?.ShowCheckState(this); }
+        }
+        internal void SetCheckState(CheckState value) { checkState = value; }
+        public bool IsSelected { get; set; }
         public void SetIsSelected(bool value, eEventSource source) { IsSelected = value; }
         public override string ToString() => Text;
     }

@@ -3,7 +3,7 @@ namespace DevComponents.DotNetBar.SuperGrid
 {
     public enum SelectionGranularity { Cell, Row, RowWithCellHighlight }
     public enum RelativeRow { None, ActiveRow, FirstRow, LastRow }
-    public enum RelativeSelection { None, ActiveCell, FirstCell, LastCell, First, Last, DataRow, FirstDataCell, PageUp, PageDown }
+    public enum RelativeSelection { None, ActiveCell, FirstCell, LastCell, First, Last, DataRow1, FirstDataCell, PageUp, PageDown }
     public enum ColumnAutoSizeMode { NotSet, None, AllCells, AllCellsExceptHeader, ColumnHeader, DisplayedCells, DisplayedCellsExceptHeader, Fill, AllButFill }
     public enum ColumnHeaderClickBehavior { None, Default, Select, SelectColumn, SortAndReorder, CommandColumnClick }
     public enum SortDirection { None, Ascending, Descending }
