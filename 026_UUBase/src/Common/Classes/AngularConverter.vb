@@ -183,6 +183,17 @@ Namespace Common.Classes
             Return a
         End Function
 
+        ''' <summary>This converter's angle (0 to 2π) as a dump angle, -π to π: the inverse of ConvertDumpRadiansToRotationRadians.</summary>
+        Public Function ConvertRotationRadianToDumpRadian(rotation As Double) As Double
+            Dim a = ConvertDumpRadiansToRotationRadians(rotation)
+            Return If(a > System.Math.PI, a - 2 * System.Math.PI, a)
+        End Function
+
+        ''' <summary>Azimuths: degrees clockwise from north, north 0 and east 90, without prefixes or postfixes.</summary>
+        Public Shared Function GetAzimuthConverter() As AngularConverter
+            Return New AngularConverter("Azimuth")
+        End Function
+
         ''' <summary>As Format, with at most digits decimals; without showTrailingZeros "30.50" is written "30.5".</summary>
         Public Function FormatDecimal(angle As Double, isDumpConvention As Boolean, digits As Integer, showTrailingZeros As Boolean) As String Implements IAngleConverter.FormatDecimal
             If Double.IsNaN(angle) OrElse Double.IsInfinity(angle) Then Return String.Empty

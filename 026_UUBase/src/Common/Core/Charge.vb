@@ -363,4 +363,25 @@ Namespace Common.Core
 
     End Class
 
+    ''' <summary>Orders the charges of a hole by where they start, from the collar towards the toe.</summary>
+    Public Class ChargePositionComparer
+        Implements IComparer(Of Charge)
+
+        Public Function Compare(x As Charge, y As Charge) As Integer Implements IComparer(Of Charge).Compare
+            If x Is y Then Return 0
+            If x Is Nothing OrElse y Is Nothing Then Return If(x Is Nothing, -1, 1)
+            Return x.From.CompareTo(y.From)
+        End Function
+
+        ''' <summary>The hole's charges from the collar to the toe, or from the toe to the collar.</summary>
+        Public Shared Function GetHoleSortedCharges(hole As Hole, fromCollar As Boolean) As List(Of Charge)
+            If hole Is Nothing Then Return New List(Of Charge)
+            Dim sorted = hole.Charges.ToList()
+            sorted.Sort(New ChargePositionComparer())
+            If Not fromCollar Then sorted.Reverse()
+            Return sorted
+        End Function
+
+    End Class
+
 End Namespace

@@ -116,6 +116,21 @@ Namespace Common.Core
             RaiseEvent PrimingPointsCollectionChanged(sender, e)
         End Sub
 
+        ''' <summary>Replaces the charges with copies of the charges given, at the same distances from the
+        ''' collar (cut at the hole's toe).</summary>
+        Public Sub ReplaceChargesFrom(source As IEnumerable(Of Charge))
+            Dim originals = source.OrderBy(Function(x) x.From).ToList()
+            Clear()
+            Dim holeLength = _owner.length()
+            For Each c In originals
+                Dim f = c.From, t = System.Math.Min(c.To, holeLength)
+                If t - f <= 0.000001 Then Continue For
+                Dim copy = c.Clone(_owner)
+                Add(copy)
+                copy.SetRange(f, t)
+            Next
+        End Sub
+
     End Class
 
     ''' <summary>

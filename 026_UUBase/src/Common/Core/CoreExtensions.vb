@@ -48,16 +48,13 @@ Namespace Common.Core
         <Extension>
         Public Sub CloneChargesOnTo(target As Hole, source As Hole)
             If target Is Nothing OrElse source Is Nothing Then Return
-            target.Charges.Clear()
-            Dim targetLength = target.length()
-            For Each c In source.Charges.OrderBy(Function(x) x.From)
-                Dim f = c.From, t = System.Math.Min(c.To, targetLength)
-                If t - f <= 0.000001 Then Continue For
-                Dim copy = c.Clone(target)
-                target.Charges.Add(copy)
-                copy.SetRange(f, t)
-            Next
+            target.Charges.ReplaceChargesFrom(source.Charges)
         End Sub
+
+        <Extension>
+        Public Function GetChargeAtPoint(hole As Hole, point As Math.Geometry.Point3, extendToNeighbours As Boolean) As Charge
+            Return If(hole Is Nothing, Nothing, hole.GetChargeAtPoint(point, extendToNeighbours))
+        End Function
 
     End Module
 
@@ -71,6 +68,28 @@ Namespace Common.Core
         <Extension>
         Public Function TryGetValidToe(charge As Charge, newToe As Double, ByRef alternative As Double, minimumLength As Double) As Boolean
             Return charge.TryGetValidToe(newToe, alternative, minimumLength)
+        End Function
+
+        <Extension>
+        Public Function GetPrimerCount(charges As IEnumerable(Of Charge)) As Integer
+            Return charges.Sum(Function(c) c.primerCount)
+        End Function
+
+        <Extension>
+        Public Function CalculateMassOfExplosives(charges As IEnumerable(Of Charge)) As Double
+            Return charges.Sum(Function(c) c.mass)
+        End Function
+
+        ''' <summary>The mass of explosive of each explosive the charges hold (charges without one left out).</summary>
+        <Extension>
+        Public Function CalculateMassByExplosive(charges As IEnumerable(Of Charge)) As Dictionary(Of Explosive, Double)
+            Dim result As New Dictionary(Of Explosive, Double)
+            For Each c In charges.Where(Function(x) x.Explosive IsNot Nothing)
+                Dim mass As Double
+                result.TryGetValue(c.Explosive, mass)
+                result(c.Explosive) = mass + c.mass
+            Next
+            Return result
         End Function
 
     End Module

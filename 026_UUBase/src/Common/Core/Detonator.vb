@@ -40,6 +40,13 @@ Namespace Common.Core
             End Set
         End Property
 
+        ''' <summary>The nominal time in whole milliseconds.</summary>
+        Public ReadOnly Property DelayTime As Integer
+            Get
+                Return CInt(System.Math.Round(_delay * 1000))
+            End Get
+        End Property
+
     End Class
 
     ''' <summary>A leg (lead wire or shock tube) length a detonator is made in, with its colour.</summary>

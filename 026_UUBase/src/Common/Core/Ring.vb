@@ -153,6 +153,13 @@ Namespace Common.Core
             Return all
         End Function
 
+        ''' <summary>Drops the loading parameters of the ring's and slot's holes, so that the ring's own load them.</summary>
+        Public Sub ClearHoleLoadingParameters()
+            For Each h In GetRingAndSlotHoles()
+                h.LoadingParameters = Nothing
+            Next
+        End Sub
+
         Private Function AllCharges() As IEnumerable(Of Charge)
             Return GetRingAndSlotHoles().SelectMany(Function(h) h.Charges)
         End Function

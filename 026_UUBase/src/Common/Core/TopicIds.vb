@@ -116,6 +116,8 @@ Namespace Common.Core
             IDH_TOPIC_X_AXIS_1 = 107
             IDH_TOPIC_Y_AXIS_1 = 108
             IDH_TOPIC_Z_AXIS_1 = 109
+            IDH_TOPIC_CREATE_A_NEW_BLAST_WINDOW = 110
+            IDH_TOPIC_IMPORT_POLYLINES_WINDOW = 111
         End Enum
 
     End Module

@@ -42,4 +42,39 @@ Namespace Common.Sorting
 
     End Class
 
+    ''' <summary>
+    ''' Orders holes by name in natural order (H2 before H10), or by length or diameter, ascending or
+    ''' descending; holes equal in length or diameter keep the order of their names.
+    ''' </summary>
+    Public Class HoleNameNaturalSortComparer
+        Implements IComparer(Of Core.Hole)
+
+        Private ReadOnly _sortBy As TableSortOptions.HoleSortOrderOptions
+        Private ReadOnly _ascending As Boolean
+
+        Public Sub New(ascending As Boolean)
+            Me.New(TableSortOptions.HoleSortOrderOptions.HoleName, ascending)
+        End Sub
+
+        Public Sub New(sortBy As TableSortOptions.HoleSortOrderOptions, ascending As Boolean)
+            _sortBy = sortBy
+            _ascending = ascending
+        End Sub
+
+        Public Function Compare(x As Core.Hole, y As Core.Hole) As Integer Implements IComparer(Of Core.Hole).Compare
+            If x Is y Then Return 0
+            If x Is Nothing OrElse y Is Nothing Then Return If(x Is Nothing, -1, 1) * If(_ascending, 1, -1)
+            Dim result = 0
+            Select Case _sortBy
+                Case TableSortOptions.HoleSortOrderOptions.Length
+                    result = Core.HoleExtensions.length(x).CompareTo(Core.HoleExtensions.length(y))
+                Case TableSortOptions.HoleSortOrderOptions.Diameter
+                    result = x.Radius.CompareTo(y.Radius)
+            End Select
+            If result = 0 Then result = NaturalSortComparer.CompareNatural(x.Id, y.Id)
+            Return If(_ascending, result, -result)
+        End Function
+
+    End Class
+
 End Namespace

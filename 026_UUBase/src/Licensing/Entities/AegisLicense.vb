@@ -55,6 +55,12 @@ Namespace Licensing.Entities
         Public Property CurrentAnalyzerLicense As AnalyzerOptions
         Public Property CurrentDeveloperLicense As DeveloperOptions
 
+        Public ReadOnly Property AllowBlockModelView As Boolean
+            Get
+                Return CurrentDesignerLicense IsNot Nothing AndAlso CurrentDesignerLicense.BlockModelView
+            End Get
+        End Property
+
         Public ReadOnly Property AllowComparisons As Boolean
             Get
                 Return CurrentAnalyzerLicense IsNot Nothing AndAlso CurrentAnalyzerLicense.Comparisons

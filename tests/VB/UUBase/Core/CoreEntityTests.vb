@@ -34,6 +34,29 @@ Namespace UUBase.CoreEntities
         End Sub
 
         <Fact>
+        Public Sub ChargesCopiedBackOntoAMovedHoleKeepTheirDistancesAndListInOrder()
+            Dim hole = HoleFactory.NewStraightHole("H10", New Point3(0, 0, 0), New Point3(0, 0, 12), 0.05, False)
+            Dim backup = HoleFactory.NewStraightHole("H10", New Point3(0, 0, 0), New Point3(0, 0, 20), 0.05, False)
+            For Each range In {Tuple.Create(14.0, 19.0), Tuple.Create(2.0, 8.0), Tuple.Create(9.0, 13.0)}
+                backup.addCharge(New Charge(New Polyline(), TestExplosive(), 0.05))
+                backup.Charges(backup.Charges.Count - 1).SetRange(range.Item1, range.Item2)
+            Next
+
+            hole.Charges.ReplaceChargesFrom(backup.Charges)
+            Assert.Equal({2.0, 9.0}, hole.Charges.Select(Function(c) System.Math.Round(c.From, 6)))
+            Assert.Equal(12.0, hole.Charges(1).To, 6)
+            Assert.Same(hole, hole.Charges(0).Hole)
+            Assert.Equal({14.0, 9.0, 2.0}, ChargePositionComparer.GetHoleSortedCharges(backup, False).Select(Function(c) System.Math.Round(c.From, 6)))
+            Assert.Equal(backup.Charges.CalculateMassOfExplosives(), backup.Charges.CalculateMassByExplosive().Single().Value, 9)
+
+            Dim holes As New List(Of Hole) From {hole, HoleFactory.NewStraightHole("H9", New Point3(1, 0, 0), New Point3(1, 0, 30), 0.05, False)}
+            holes.Sort(New Global.UUBase.Common.Sorting.HoleNameNaturalSortComparer(True))
+            Assert.Equal({"H9", "H10"}, holes.Select(Function(h) h.Id))
+            holes.Sort(New Global.UUBase.Common.Sorting.HoleNameNaturalSortComparer(Global.UUBase.Common.Sorting.TableSortOptions.HoleSortOrderOptions.Length, False))
+            Assert.Equal({"H9", "H10"}, holes.Select(Function(h) h.Id))
+        End Sub
+
+        <Fact>
         Public Sub ShorteningOrSurveyingAHoleMovesItsChargesByTheRule()
             Dim hole = HoleFactory.NewStraightHole("H1", New Point3(0, 0, 0), New Point3(0, 0, 20), 0.05, False)
             hole.addCharge(New Charge(New Polyline(), TestExplosive(), 0.05))

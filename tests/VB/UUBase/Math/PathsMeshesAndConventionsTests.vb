@@ -82,6 +82,8 @@ Namespace UUBase.Math
             Near(260 * System.Math.PI / 180, signed.Parse("-100", False))
             Assert.Equal(AngularConverter.QuadrantNumber.Third, signed.whichQuadrant(200 * System.Math.PI / 180))
             Assert.Equal(signed.Format(20 * System.Math.PI / 180, False, Nothing, False), signed.Format(200 * System.Math.PI / 180, True, Nothing, False))
+            ' A dump typed in a convention's rotation reads back as the dump, backwards dumps negative.
+            Near(-0.3, signed.ConvertRotationRadianToDumpRadian(signed.ConvertDumpRadiansToRotationRadians(-0.3)))
             Using ms As New IO.MemoryStream()
                 bearing.Write(ms, calmeZo.Aegis.Base.Version.MostRecent)
                 ms.Position = 0

@@ -351,6 +351,14 @@ Namespace Common.Math.Geometry
         Public Property Points As List(Of PointF)
         Public Property AssociatedObject As Object
 
+        ''' <summary>The way the chain runs: from its first point to its last (zero for fewer than two points).</summary>
+        Public ReadOnly Property ApproximateDirectionVector As VectorF
+            Get
+                If Points.Count < 2 Then Return VectorF.Empty()
+                Return VectorF.FromDifferenceOf(Points(Points.Count - 1), Points(0))
+            End Get
+        End Property
+
         Public ReadOnly Property Segments As List(Of LineSegmentF)
             Get
                 Dim result As New List(Of LineSegmentF)

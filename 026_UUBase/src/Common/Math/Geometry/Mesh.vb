@@ -545,6 +545,22 @@ Namespace Common.Math.Geometry
             End Get
         End Property
 
+        ''' <summary>The eight corners of the box (none for an empty box).</summary>
+        Public ReadOnly Property Points As List(Of Point3)
+            Get
+                Dim corners As New List(Of Point3)
+                If IsEmpty Then Return corners
+                For Each x In {Min.X, Max.X}
+                    For Each y In {Min.Y, Max.Y}
+                        For Each z In {Min.Z, Max.Z}
+                            corners.Add(New Point3(x, y, z))
+                        Next
+                    Next
+                Next
+                Return corners
+            End Get
+        End Property
+
         Public Sub Update(p As Point3)
             Min = New Point3(System.Math.Min(Min.X, p.X), System.Math.Min(Min.Y, p.Y), System.Math.Min(Min.Z, p.Z))
             Max = New Point3(System.Math.Max(Max.X, p.X), System.Math.Max(Max.Y, p.Y), System.Math.Max(Max.Z, p.Z))

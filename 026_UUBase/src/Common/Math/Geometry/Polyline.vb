@@ -313,6 +313,15 @@ Namespace Common.Math.Geometry
             Return path.intersectionPoint(plane)
         End Function
 
+        ''' <summary>True when a segment of the path runs straight up or down (no horizontal extent).</summary>
+        Public Function containsVerticalSegments() As Boolean
+            For i = 0 To _pointList.Count - 2
+                Dim a = _pointList(i), b = _pointList(i + 1)
+                If System.Math.Sqrt((b.X - a.X) ^ 2 + (b.Y - a.Y) ^ 2) < 0.000001 AndAlso System.Math.Abs(b.Z - a.Z) > 0.000001 Then Return True
+            Next
+            Return False
+        End Function
+
         Public Function transform(m As Double(,)) As PiecewiseLinearPath3
             Return New PiecewiseLinearPath3(_pointList.Select(Function(p) p.transform(m))) With {.ImportedColor = ImportedColor}
         End Function

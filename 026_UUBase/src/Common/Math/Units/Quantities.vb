@@ -1430,6 +1430,11 @@ Namespace Common.Math.Units
             RadianMathematicPositive_x0z_zAxis = Radian
         End Enum
 
+        ''' <summary>What an angle input measures, as the index of the unit it is shown in: rotations in degrees.</summary>
+        Public Enum Dimension
+            Rotation = Unit.Degrees
+        End Enum
+
         Friend Shared ReadOnly Table As UnitDefinition() = {
             New UnitDefinition("°", 0.017453292519943295),
             New UnitDefinition("rad", 1.0)}
