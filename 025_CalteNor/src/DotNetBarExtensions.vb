@@ -268,7 +268,7 @@ Public Module DotNetBarExtensions
 
                     If TypeOf go Is GridColumnAngle Then
                         Dim angle_col As GridColumnAngle = DirectCast(go, GridColumnAngle)
-                        cell.Value = angle_col.AngleConvention.ConvertRotationFormatToRotationRadian(new_value_load, False)
+                        cell.Value = angle_col.AngleConvention.Parse(new_value_load, False)
                     ElseIf Double.TryParse(new_value_load, dbl) Then
                         parsed = dbl
                         If u IsNot Nothing AndAlso parsed.HasValue Then

@@ -210,7 +210,8 @@ namespace DevComponents.DotNetBar
         public Size FixedSize { get; set; }
         public int ImagePaddingHorizontal { get; set; }
         public string Symbol { get; set; }
-        public Font PopupFont => Font ?? SystemFonts.MenuFont;
+        private Font popupFont;
+        public Font PopupFont { get => popupFont ?? Font ?? SystemFonts.MenuFont; set => popupFont = value; }
         private Control sourceControl;
         public void SetSourceControl(Control c) { sourceControl = c; }
         public event EventHandler PopupShowing;

@@ -13,7 +13,7 @@ Namespace Common.Core
     ''' scenario's blasts (Index): the charges whose BlastId is that place are the blast's.
     ''' </summary>
     Public MustInherit Class Blast
-        Implements INotifyPropertyChanged
+        Implements INotifyPropertyChanged, Interfaces.ICoreEntity
 
         ''' <summary>The version of what WriteToStream writes; 6 adds the sequencing and timing parameters.</summary>
         Private Const StreamVersion As Integer = 6
@@ -39,7 +39,7 @@ Namespace Common.Core
             _id = If(id, String.Empty)
         End Sub
 
-        Public Property Id As String
+        Public Property Id As String Implements Interfaces.ICoreEntity.ID
             Get
                 Return _id
             End Get
