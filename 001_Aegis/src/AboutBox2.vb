@@ -132,7 +132,7 @@ Public Class AboutBox2
         ' Any license type not listed adds nothing after the general information and leaves the
         ' distributor label with its designer text.
         Select Case AegisLicenseManager.LicenseType
-            Case UUBase.Common.files.LicenseFileType.LicenseType.ClientServer
+            Case UUBase.Common.files.LicenseFileType.LicenseType.Aegis
                 sb.AppendLine(My.Resources.UI_Strings.str_SYNOLOR_License_Information)
                 Dim EStringLicensed As String = String.Empty
                 Dim licensed_modules = Await AegisLicenseManager.ClientServerLicenseManager.GetCurrentAegisLicenseModules()
@@ -155,15 +155,15 @@ Public Class AboutBox2
                 sb.AppendFormat("{0}", LicenseHelper.SelneViaLicensingInformation(AegisLicenseManager.SelneViaLicenseManager.DesignerSelneViaLicenseLock)).AppendLine()
 
                 Me.lbl_distributor.Text = String.Format(distributor, "calmeZo")
-            Case UUBase.Common.files.LicenseFileType.LicenseType.Synelin
+            Case UUBase.Common.files.LicenseFileType.LicenseType.Datamine
                 sb.AppendLine(My.Resources.UI_Strings.str_SYNOLOR_License_Information)
                 Dim main = CType(Me.Owner, Main)
-                sb.AppendFormat("{0}", LicenseHelper.SynelinLicensingInformation(TryCast(AegisLicenseManager.SynelinLicenseManager.SynelinDesignerLicenseLock, UUBase.Licensing.Entities.Synelin.DmLicense))).AppendLine()
+                sb.AppendFormat("{0}", LicenseHelper.SynelinLicensingInformation(TryCast(AegisLicenseManager.DatamineLicenseManager.DatamineDesignerLicenseLock, UUBase.Licensing.Entities.Synelin.DmLicense))).AppendLine()
                 Me.lbl_distributor.Text = String.Format(distributor, "Synelin Corporation")
             Case UUBase.Common.files.LicenseFileType.LicenseType.DiscConnected
                 sb.AppendLine(My.Resources.UI_Strings.str_Disc_License_Information)
                 Me.lbl_distributor.Text = String.Format(distributor, "calmeZo")
-            Case UUBase.Common.files.LicenseFileType.LicenseType.Dongle
+            Case UUBase.Common.files.LicenseFileType.LicenseType.Pantherware
                 ' AegisDongle is set by the caller. When it is Nothing, no dongle details or
                 ' distributor are shown.
                 If Me.AegisDongle IsNot Nothing Then
@@ -178,7 +178,7 @@ Public Class AboutBox2
 
 #Region "Uncategorized Events"
 
-    Private Async Sub AboutBox2_Load(sender As Object, e As EventArgs)
+    Private Async Sub AboutBox2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Await _InitializeAsync()
     End Sub
 
@@ -190,7 +190,7 @@ Public Class AboutBox2
 
 #Region "Paths Panel Events"
 
-    Private Sub PathsPanel_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs)
+    Private Sub PathsPanel_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles PathsPanel.Scroll
         PathsPanel_ScrollEx()
     End Sub
 

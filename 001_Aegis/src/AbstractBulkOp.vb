@@ -5,6 +5,11 @@ Public MustInherit Class AbstractBulkOp
 
     Private _scenario As Scenario
 
+    ''' <summary>An operation on rings of the scenario.</summary>
+    Protected Sub New(scenario As Scenario)
+        _scenario = scenario
+    End Sub
+
     ''' <summary>
     ''' Makes each target ring active in turn, runs the operation on it, then restores the ring set
     ''' and ring that were active before.

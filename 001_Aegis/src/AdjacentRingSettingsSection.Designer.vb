@@ -107,7 +107,7 @@ Partial Public Class AdjacentRingSettingsSection
     Me.lspHoleStyle.Image = CType(resources.GetObject("lspHoleStyle.Image"), System.Drawing.Image)
     resources.ApplyResources(Me.lspHoleStyle, "lspHoleStyle")
     Me.lspHoleStyle.Name = "lspHoleStyle"
-    Me.lspHoleStyle.NoColorText = Global.Localization.aegis.Common.txt_none
+    Me.lspHoleStyle.NoColorText = My.Resources.UI_Strings.str_None
     Me.lspHoleStyle.SelectedColor = System.Drawing.Color.Blue
     Me.lspHoleStyle.SelectedDashStyle = System.Drawing.Drawing2D.DashStyle.Dot
     LineStyle22.Color = System.Drawing.Color.Blue

@@ -22,6 +22,16 @@ Partial Public Class AegisPath
 
     End Sub
 
+    ''' <summary>A path with every field given (Clone, ring-set creation).</summary>
+    Public Sub New(ByVal points As ICollection(Of UUBase.Common.Math.Geometry.Point3), ByVal color As Color, ByVal id As String, ByVal SourceFile As String, ByVal importDate As Date, ByVal groupName As String, ByVal visible As Boolean, ByVal reportStyle As UUBase.Common.ObjectStyles.LineStyle2, ByVal descriptiveTags As List(Of String))
+        Me.New(points, color, id, SourceFile)
+        m_importDate = importDate
+        m_groupName = groupName
+        _visible = visible
+        _reportStyle = reportStyle
+        m_descriptiveTags = descriptiveTags
+    End Sub
+
     ''' <summary>Reads a path written by WriteToStream: the CAD path, then this class's versioned block.</summary>
     Public Sub New(ByVal inputStream As Stream)
         MyBase.New(inputStream)

@@ -159,8 +159,8 @@ Public Class AnalyzerOptionsManager : Implements INotifyPropertyChanged
         ' the selected scenario or blast. Such a button can therefore show its unlocked icon while
         ' still being disabled.
         CostModelManagerImage = If(license IsNot Nothing AndAlso license.AllowAdvancedCosting,
-                            My.Resources.Icons.cost_models_manager_48x48,
-                            My.Resources.Icons.cost_models_manager_locked_48x48)
+                            My.Resources.cost_models_manager_48x48,
+                            My.Resources.cost_models_manager_locked_48x48)
         CostModelManagerTooltipText = If(license IsNot Nothing AndAlso license.AllowAdvancedCosting,
                             My.Resources.UI_Strings.str_The_Cost_Model_Manager_allows_the_user,
                             My.Resources.UI_Strings.str_Required_license_could_not_be_found7)
@@ -170,8 +170,8 @@ Public Class AnalyzerOptionsManager : Implements INotifyPropertyChanged
         ' Apply costs depends on the license alone and stays enabled with no scenario selected.
         isApplyCostsEnabled = license IsNot Nothing AndAlso license.AllowAdvancedCosting
         ApplyCostsImage = If(license IsNot Nothing AndAlso license.AllowAdvancedCosting,
-                            My.Resources.Icons.cost_model_add_32x32,
-                            My.Resources.Icons.cost_model_add_locked_32x32)
+                            My.Resources.cost_model_add_32x32,
+                            My.Resources.cost_model_add_locked_32x32)
         ApplyCostsTooltipText = If(license IsNot Nothing AndAlso license.AllowAdvancedCosting,
                             My.Resources.UI_Strings.str_Select_cost_model_to_apply_to_the1,
                             My.Resources.UI_Strings.str_Required_license_could_not_be_found6)
@@ -181,8 +181,8 @@ Public Class AnalyzerOptionsManager : Implements INotifyPropertyChanged
         ' No isScenarioCostsEnabled is set here. That flag also needs a scenario with costs
         ' applied and is set in UpdateScenarioLicense.
         ScenarioCostsImage = If(license IsNot Nothing AndAlso license.AllowAdvancedCosting,
-                            My.Resources.Icons.cost_statement_32x32,
-                            My.Resources.Icons.cost_statement_locked_32x32)
+                            My.Resources.cost_statement_32x32,
+                            My.Resources.cost_statement_locked_32x32)
         ScenarioCostsTooltipText = If(license IsNot Nothing AndAlso license.AllowAdvancedCosting,
                             My.Resources.UI_Strings.str_View_the_scenario_costs_calculated,
                             My.Resources.UI_Strings.str_Required_license_could_not_be_found5)
@@ -192,8 +192,8 @@ Public Class AnalyzerOptionsManager : Implements INotifyPropertyChanged
         ' add break 
         isBreakEnabled = license IsNot Nothing AndAlso license.AllowBreak
         BreakButtonImage = If(license IsNot Nothing AndAlso license.AllowBreak,
-                            My.Resources.Icons.break_workbook_48x48,
-                            My.Resources.Icons.break_workbook_locked_48x48)
+                            My.Resources.break_workbook_48x48,
+                            My.Resources.break_workbook_locked_48x48)
         BreakButtonTooltipText = If(license IsNot Nothing AndAlso license.AllowBreak,
                             My.Resources.UI_Strings.str_Open_the_break_workbook_to_access,
                             My.Resources.UI_Strings.str_Required_license_could_not_be_found4)
@@ -202,8 +202,8 @@ Public Class AnalyzerOptionsManager : Implements INotifyPropertyChanged
                             My.Resources.UI_Strings.str_Break_Workbook_Disabled)
         ' update advanced isosurface button
         AdvancedIsosurfaceButtonImage = If(license IsNot Nothing AndAlso license.AllowAdvancedIsosurface,
-                            My.Resources.Icons.advanced_isosurface_32x32,
-                            My.Resources.Icons.advanced_isosurface_locked_32x32)
+                            My.Resources.advanced_isosurface_32x32,
+                            My.Resources.advanced_isosurface_locked_32x32)
         AdvancedIsosurfaceButtonTooltipText = If(license IsNot Nothing AndAlso license.AllowAdvancedIsosurface,
                             My.Resources.UI_Strings.str_Create_an_isosurface_mesh_using,
                             My.Resources.UI_Strings.str_Required_license_could_not_be_found3)
@@ -212,8 +212,8 @@ Public Class AnalyzerOptionsManager : Implements INotifyPropertyChanged
                             My.Resources.UI_Strings.str_Advanced_Isosurface_Disabled)
         ' update generate field button
         GenerateFieldButtonImage = If(license IsNot Nothing AndAlso license.AllowFields,
-                            My.Resources.Icons.field_add_32x32,
-                            My.Resources.Icons.field_add_locked_32x32)
+                            My.Resources.field_add_32x32,
+                            My.Resources.field_add_locked_32x32)
         GenerateFieldButtonTooltipText = If(license IsNot Nothing AndAlso license.AllowFields,
                             My.Resources.UI_Strings.str_Generate_field_for_the_selected_blast,
                             My.Resources.UI_Strings.str_Required_license_could_not_be_found2)
@@ -222,8 +222,8 @@ Public Class AnalyzerOptionsManager : Implements INotifyPropertyChanged
                             My.Resources.UI_Strings.str_Generate_Field_Disabled)
         'Update mesh field button
         MeshFieldButtonImage = If(license IsNot Nothing AndAlso license.AllowFields,
-                            My.Resources.Icons.field_mesh_32x32,
-                            My.Resources.Icons.field_mesh_locked_32x32)
+                            My.Resources.field_mesh_32x32,
+                            My.Resources.field_mesh_locked_32x32)
         MeshFieldButtonTooltipText = If(license IsNot Nothing AndAlso license.AllowFields,
                             My.Resources.UI_Strings.str_Mesh_the_field_at_specific_isovalue,
                             My.Resources.UI_Strings.str_Required_license_could_not_be_found1)
@@ -235,8 +235,8 @@ Public Class AnalyzerOptionsManager : Implements INotifyPropertyChanged
         ' The image and tooltips use the computed flag instead of repeating the license test, so
         ' they keep the same rule that no license counts as allowed.
         ViewFieldButtonImage = If(isViewFieldEnabled,
-                            My.Resources.Icons.field_view_32x32,
-                            My.Resources.Icons.field_view_locked_32x32)
+                            My.Resources.field_view_32x32,
+                            My.Resources.field_view_locked_32x32)
         ViewFieldButtonTooltipText = If(isViewFieldEnabled,
                             My.Resources.UI_Strings.str_Display_hide_the_fields_in_all_views,
                             My.Resources.UI_Strings.str_Required_license_could_not_be_found)
@@ -291,7 +291,7 @@ Public Class AnalyzerOptionsManager : Implements INotifyPropertyChanged
             ' The resource text takes the line break as its {0} placeholder, so the caption is
             ' split over two lines on the ribbon button.
             LicenseButtonText = String.Format(My.Resources.UI_Strings.str_Release0Analyzer, Environment.NewLine)
-            LicenseButtonImage = My.Resources.Icons.key_remove_32x32
+            LicenseButtonImage = My.Resources.key_remove_32x32
             LicenseButtonTooltipText = My.Resources.UI_Strings.str_ReleaseTheCurrentAnalyzerLicense
             LicenseButtonTooltipTitle = My.Resources.UI_Strings.str_ReleaseAnalyzerLicense
             Return
@@ -303,7 +303,7 @@ Public Class AnalyzerOptionsManager : Implements INotifyPropertyChanged
         ' This is reached when there is no license or the license holds no analyzer license. In
         ' both cases the button offers to retrieve one.
         LicenseButtonText = String.Format(My.Resources.UI_Strings.str_Retrieve0Analyzer, Environment.NewLine)
-        LicenseButtonImage = My.Resources.Icons.key_add_32x32
+        LicenseButtonImage = My.Resources.key_add_32x32
         LicenseButtonTooltipText = My.Resources.UI_Strings.str_Attempt_to_lock_an_Analyzer_license
         LicenseButtonTooltipTitle = My.Resources.UI_Strings.str_Retrieve_Analyzer_License
     End Sub

@@ -12,7 +12,59 @@ Public Class ApplyToMultipleForm
         HoleDiameter
         ReferenceLinePosition
     End Enum
+
+    ''' <summary>
+    ''' What the form does to the checked rings (its help topic follows it).
+    ''' </summary>
+    Public Enum RingAction
+        ChangeHoleDiameter
+        ChangeExplosive
+        MoveRings
+        ReDrill
+        ReLoad
+        RePrime
+    End Enum
 #End Region
+
+    ''' <summary>
+    ''' The form for one aspect of the active ring set's rings: the hole diameter (the diameter with the most
+    ''' hole length preset), the explosive (the explosive with the most mass preset as the one to replace), or the
+    ''' position of the rings along the reference line. The active ring is checked at first.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, aspect As AspectToChange)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+
+        Dim ringSet As RingSet = ActiveProject.ActiveScenario.ActiveRingSet
+        Select Case aspect
+            Case AspectToChange.HoleDiameter
+                m_Action = RingAction.ChangeHoleDiameter
+                Changehole_diameter = New ChangeHoleDiameterControl()
+                Changehole_diameter.DisplayBaseUnits = ActiveProject.Metric
+                Changehole_diameter.Drill = ringSet.Drill
+                Changehole_diameter.HoleDiameter = GetMaxRingRadius(ringSet.RingEntities)
+                SetUpForMoveRings(Changehole_diameter)
+            Case AspectToChange.ExplosiveType
+                m_Action = RingAction.ChangeExplosive
+                ChangeExplosive = New ChangeExplosiveControl()
+                ChangeExplosive.DisplayBaseUnits = ActiveProject.Metric
+                ChangeExplosive.ExplosiveProvider = _global.ExplosiveProvider
+                ChangeExplosive.ExplosiveToReplace = GetMostCommonExplosiveByMass(ringSet.RingEntities)
+                SetUpForMoveRings(ChangeExplosive)
+            Case AspectToChange.ReferenceLinePosition
+                m_Action = RingAction.MoveRings
+                MoveRings = New MoveRingsControl()
+                MoveRings.DisplayBaseUnits = ActiveProject.Metric
+                SetUpForMoveRings(MoveRings)
+        End Select
+
+        ringSelectionControl.RingSet = ringSet
+        ringSelectionControl.SelectedRing = ringSet.SelectedRing
+        AddHandler ringSelectionControl.Rings.CollectionChanged, AddressOf Rings_CollectionChanged
+        AddHandler Me.HelpButtonClicked, AddressOf ApplyToMultipleForm_HelpButtonClicked
+        ringSelectionControl.SelectActiveRing()
+        okButton.Enabled = ringSelectionControl.Rings.Count > 0
+    End Sub
 
 #Region "Member Variables"
     ''' <summary>

@@ -10,6 +10,24 @@ Imports calmeZo.Utilities.Serialization.Binary
 Public Class ArrowItem
     Implements IRectangularReportItem
 
+    ''' <summary>A black arrow of 100 x 40, and the properties the editor shows.</summary>
+    Public Sub New()
+        _size = New Size(100, 40)
+        _lineColor = Color.Black
+        _lineWidth = 1
+        _fillColor = Color.Black
+        _headFraction = 0.3F
+        _lineWidthFraction = 0.3F
+        _propertySettingsList = New List(Of PropertySettings)
+        buildPropertySettingsList()
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
 #Region "Settings"
 
     ''' <summary>

@@ -15,6 +15,7 @@ Public Class AxisDisplaySettingsSection
     ''' <summary>The page of one axis of the grid, under the caption given.</summary>
     Private Sub New(global_settings As GlobalSettings, grid_settings As GridDisplaySettings, axis_settings As AxisDisplaySettings, caption As String)
         MyBase.New(global_settings, axis_settings)
+        InitializeComponent()
         _my_settings = grid_settings
         _sis = axis_settings
         node_axis.Text = caption

@@ -29,6 +29,33 @@ Public Class BatchRenameForm : Inherits ChildFormSuperClass : Implements INotify
 
     Private mRingNameOriginPosition As RingNamingOriginPosition
 
+    ''' <summary>Edits a naming convention; the preview shows ten names it makes.</summary>
+    Public Sub New(globalSettings As GlobalSettings, namingConvention As UUBase.Common.Names.SequentialNamingConvention)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        Me.NamingConvention = namingConvention
+        NamingConventionControl.NamingConvention = namingConvention
+        RefreshPreview()
+    End Sub
+
+    ''' <summary>Edits the naming convention of the ring set's rings; the preview shows the name each ring gets.</summary>
+    Public Sub New(globalSettings As GlobalSettings, namingConvention As UUBase.Common.Names.SequentialNamingConvention, ringSet As RingSet)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        mSubjectRingSet = ringSet
+        WindowTitle = String.Format(My.Resources.UI_Strings.str_Rename_All_Rings_in, ringSet.ID)
+        Me.NamingConvention = namingConvention
+        NamingConventionControl.NamingConvention = namingConvention
+        RefreshPreview()
+    End Sub
+
+    ''' <summary>Edits the naming convention of the ring's holes.</summary>
+    Public Sub New(globalSettings As GlobalSettings, namingConvention As UUBase.Common.Names.SequentialNamingConvention, ringEntity As RingEntity)
+        Me.New(globalSettings, namingConvention)
+        mSubjectEntity = ringEntity
+        WindowTitle = String.Format(My.Resources.UI_Strings.str_Rename_all_Holes_in, ringEntity.Id)
+    End Sub
+
     Protected Sub OnPropertyChanged(ByVal propertyName As String)
 
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyName))

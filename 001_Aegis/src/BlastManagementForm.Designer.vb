@@ -247,7 +247,7 @@ Partial Class BlastManagementForm
         'ButtonItem1
         '
         Me.ButtonItem1.AutoExpandOnClick = True
-        Me.ButtonItem1.Image = My.Resources.Icons.plane_32x32
+        Me.ButtonItem1.Image = My.Resources.plane_32x32
         Me.ButtonItem1.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.ButtonItem1.Name = "ButtonItem1"
         Me.ButtonItem1.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.btn_realistic_view, Me.btn_relative_view, Me.btn_relative_hole_view})
@@ -273,7 +273,7 @@ Partial Class BlastManagementForm
         '
         'btn_show_wireframes
         '
-        Me.btn_show_wireframes.Image = My.Resources.Icons.mesh_select_32x32
+        Me.btn_show_wireframes.Image = My.Resources.mesh_select_32x32
         Me.btn_show_wireframes.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_show_wireframes.Name = "btn_show_wireframes"
         Me.btn_show_wireframes.SubItemsExpandWidth = 14
@@ -283,7 +283,7 @@ Partial Class BlastManagementForm
         'btn_rs_view_settings
         '
         Me.btn_rs_view_settings.BeginGroup = True
-        Me.btn_rs_view_settings.Image = My.Resources.Icons.settings_options_24x24
+        Me.btn_rs_view_settings.Image = My.Resources.settings_options_24x24
         Me.btn_rs_view_settings.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_rs_view_settings.Name = "btn_rs_view_settings"
         Me.btn_rs_view_settings.SubItemsExpandWidth = 14
@@ -292,7 +292,7 @@ Partial Class BlastManagementForm
         '
         'btn_add_blast
         '
-        Me.btn_add_blast.Image = My.Resources.Icons.blast_new_32x32
+        Me.btn_add_blast.Image = My.Resources.blast_new_32x32
         Me.btn_add_blast.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_add_blast.Name = "btn_add_blast"
         Me.btn_add_blast.SubItemsExpandWidth = 14
@@ -301,7 +301,7 @@ Partial Class BlastManagementForm
         '
         'btn_assign_to_selected_blast
         '
-        Me.btn_assign_to_selected_blast.Image = My.Resources.Icons.blast_assign_to_32x32
+        Me.btn_assign_to_selected_blast.Image = My.Resources.blast_assign_to_32x32
         Me.btn_assign_to_selected_blast.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_assign_to_selected_blast.Name = "btn_assign_to_selected_blast"
         Me.btn_assign_to_selected_blast.SubItemsExpandWidth = 14
@@ -310,7 +310,7 @@ Partial Class BlastManagementForm
         '
         'btn_merge_blasts
         '
-        Me.btn_merge_blasts.Image = My.Resources.Icons.blast_merge_32x32
+        Me.btn_merge_blasts.Image = My.Resources.blast_merge_32x32
         Me.btn_merge_blasts.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_merge_blasts.Name = "btn_merge_blasts"
         Me.btn_merge_blasts.SubItemsExpandWidth = 14
@@ -320,7 +320,7 @@ Partial Class BlastManagementForm
         'btn_undo
         '
         Me.btn_undo.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.btn_undo.Image = My.Resources.Icons.undo_32x32
+        Me.btn_undo.Image = My.Resources.undo_32x32
         Me.btn_undo.Name = "btn_undo"
         Me.btn_undo.SubItemsExpandWidth = 14
         SuperTooltip1.SetSuperTooltip(Me.btn_undo, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("btn_undo.SuperTooltip"), resources.GetString("btn_undo.SuperTooltip1"), resources.GetString("btn_undo.SuperTooltip2"), CType(resources.GetObject("btn_undo.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("btn_undo.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("btn_undo.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
@@ -329,7 +329,7 @@ Partial Class BlastManagementForm
         'btn_redo
         '
         Me.btn_redo.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.btn_redo.Image = My.Resources.Icons.redo_32x32
+        Me.btn_redo.Image = My.Resources.redo_32x32
         Me.btn_redo.Name = "btn_redo"
         Me.btn_redo.SubItemsExpandWidth = 14
         SuperTooltip1.SetSuperTooltip(Me.btn_redo, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("btn_redo.SuperTooltip"), resources.GetString("btn_redo.SuperTooltip1"), resources.GetString("btn_redo.SuperTooltip2"), CType(resources.GetObject("btn_redo.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("btn_redo.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("btn_redo.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
@@ -337,7 +337,7 @@ Partial Class BlastManagementForm
         '
         'btn_help
         '
-        Me.btn_help.Image = My.Resources.Icons.help_32x32
+        Me.btn_help.Image = My.Resources.help_32x32
         Me.btn_help.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_help.Name = "btn_help"
         Me.btn_help.SubItemsExpandWidth = 14
@@ -346,7 +346,7 @@ Partial Class BlastManagementForm
         '
         'btn_delete_blast
         '
-        Me.btn_delete_blast.Image = My.Resources.Icons.blast_delete_32x32
+        Me.btn_delete_blast.Image = My.Resources.blast_delete_32x32
         Me.btn_delete_blast.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_delete_blast.Name = "btn_delete_blast"
         Me.btn_delete_blast.SubItemsExpandWidth = 14

@@ -308,7 +308,7 @@ Public Class BlastManagementForm
     End Function
 #End Region
 #Region "IParentForm"
-    ReadOnly Property BottomRight As System.Drawing.Point
+    ReadOnly Property BottomRight As System.Drawing.Point Implements IParentForm.BottomRight
         Get
             ' Right and Bottom are the form's edges in its parent's coordinates.
             Return New System.Drawing.Point(Right, Bottom)

@@ -5,6 +5,15 @@ Imports calmeZo.Utilities.Serialization.Binary
 Public MustInherit Class BorderReportItem
     Implements IRectangularReportItem
 
+    ''' <summary>An item of 200 x 100 with a black border line, and the properties the editor shows.</summary>
+    Protected Sub New()
+        _propertySettingsList = New List(Of PropertySettings)
+        _size = New Size(200, 100)
+        _borderColor = Color.Black
+        _borderWidth = 1
+        buildPropertySettingsList()
+    End Sub
+
 #Region " Class Members "
 
 #Region " Property Settings "

@@ -201,7 +201,7 @@ Partial Class BridgeRingOutlinesControl
         Me.dui_right_offset.isNaNDisplayed = False
         Me.dui_right_offset.LeaveSpaceForPushButton = False
         Me.dui_right_offset.Name = "dui_right_offset"
-        Me.dui_right_offset.NumberOfSignificantDigits = 0
+        Me.dui_right_offset.DisplayedDigits = 0
         Me.dui_right_offset.PushButtonImage = CType(resources.GetObject("dui_right_offset.PushButtonImage"), System.Drawing.Image)
         Me.dui_right_offset.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.LeaveEmpty
         '
@@ -223,7 +223,7 @@ Partial Class BridgeRingOutlinesControl
         Me.dui_left_offset.isNaNDisplayed = False
         Me.dui_left_offset.LeaveSpaceForPushButton = False
         Me.dui_left_offset.Name = "dui_left_offset"
-        Me.dui_left_offset.NumberOfSignificantDigits = 0
+        Me.dui_left_offset.DisplayedDigits = 0
         Me.dui_left_offset.PushButtonImage = CType(resources.GetObject("dui_left_offset.PushButtonImage"), System.Drawing.Image)
         Me.dui_left_offset.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.LeaveEmpty
         '
@@ -246,7 +246,7 @@ Partial Class BridgeRingOutlinesControl
         Me.dui_collar_offset.LeaveSpaceForPushButton = False
         Me.dui_collar_offset.MaxBaseValue = 0R
         Me.dui_collar_offset.Name = "dui_collar_offset"
-        Me.dui_collar_offset.NumberOfSignificantDigits = 0
+        Me.dui_collar_offset.DisplayedDigits = 0
         Me.dui_collar_offset.PushButtonImage = CType(resources.GetObject("dui_collar_offset.PushButtonImage"), System.Drawing.Image)
         Me.dui_collar_offset.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.LeaveEmpty
         '
@@ -259,7 +259,7 @@ Partial Class BridgeRingOutlinesControl
         Me.dui_toe_offset.isNaNDisplayed = False
         Me.dui_toe_offset.LeaveSpaceForPushButton = False
         Me.dui_toe_offset.Name = "dui_toe_offset"
-        Me.dui_toe_offset.NumberOfSignificantDigits = 0
+        Me.dui_toe_offset.DisplayedDigits = 0
         Me.dui_toe_offset.PushButtonImage = CType(resources.GetObject("dui_toe_offset.PushButtonImage"), System.Drawing.Image)
         Me.dui_toe_offset.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.LeaveEmpty
         '

@@ -52,23 +52,23 @@ Public Class BridgeRingOutlinesForm
     End Sub
 
     Private Sub btn_options_ShowTrailingZerosCheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles btn_options.ShowTrailingZerosCheckedChanged
-        Me.ShowTrailingZeros(Me.btn_options.ShowTrailingZeroesChecked)
+        ControlExtensions.ShowTrailingZeros(Me, Me.btn_options.ShowTrailingZeroesChecked)
     End Sub
 
     Private Sub btn_options_ShowUnitSelectorsChecked(ByVal sender As Object, ByVal e As EventArgs) Handles btn_options.ShowUnitSelectorsCheckedChanged
-        Me.ShowUnitSelectors(Me.btn_options.ShowUnitSelectorsChecked)
+        ControlExtensions.ShowUnitSelectors(Me, Me.btn_options.ShowUnitSelectorsChecked)
     End Sub
 
     Private Sub btn_decrease_digits_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_decrease_digits.Click
         ' The display reads the count back from the controller after the change, so it shows the
         ' value the controller actually holds.
         Me.Controller.GenerateOutlineController.DecreaseDecimalDigits()
-        Me.ChangeNumberOfDecimals(Me.Controller.GenerateOutlineController.NumDecimalDigits)
+        ControlExtensions.ChangeNumberOfDecimals(Me, Me.Controller.GenerateOutlineController.NumDecimalDigits)
     End Sub
 
     Private Sub btn_increase_digits_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_increase_digits.Click
         Me.Controller.GenerateOutlineController.IncreaseDecimalDigits()
-        Me.ChangeNumberOfDecimals(Me.Controller.GenerateOutlineController.NumDecimalDigits)
+        ControlExtensions.ChangeNumberOfDecimals(Me, Me.Controller.GenerateOutlineController.NumDecimalDigits)
     End Sub
 
     Private _outlineMeshes As List(Of UU_CAD.CADMesh)

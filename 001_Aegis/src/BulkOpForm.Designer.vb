@@ -157,14 +157,14 @@ Partial Class BulkOpForm
         '
         'btn_displaySettings
         '
-        Me.btn_displaySettings.Image = My.Resources.StrokeIcons.settings_options_16x16
+        Me.btn_displaySettings.Image = My.Resources.settings_options_16x16
         Me.btn_displaySettings.Name = "btn_displaySettings"
         resources.ApplyResources(Me.btn_displaySettings, "btn_displaySettings")
         '
         'btn_collapse
         '
         Me.btn_collapse.BeginGroup = True
-        Me.btn_collapse.Image = My.Resources.StrokeIcons.tree_16x16
+        Me.btn_collapse.Image = My.Resources.tree_16x16
         Me.btn_collapse.Name = "btn_collapse"
         resources.ApplyResources(Me.btn_collapse, "btn_collapse")
         '

@@ -73,6 +73,23 @@ Public Class BulkOpForm
         ' Add any initialization after the InitializeComponent() call.
 
     End Sub
+
+    ''' <summary>
+    ''' Bulk operations on the rings of the active scenario (or of its active ring set): the chosen operation runs on
+    ''' the checked rings, holes, charges or priming points; the rings come back as they were unless the form is
+    ''' closed with OK.
+    ''' </summary>
+    Sub New(globalSettings As GlobalSettings, level As ContextLevel)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _Scenario = _global.ActiveProject.ActiveScenario
+        _Level = level
+        _parameters = New Settings() With {.Metric = UUBase.Common.Math.UnitEnumerations.GeneralUnitType.Project}
+        _message = NotificationLabel1.Message
+        StoreAllRingStates(level)
+        AddHandler Me.FormClosing, AddressOf BulkOpForm_FormClosing
+        cmbSelectOp.Initialize(GetType(BulkOperation), BulkOperation.DeleteHoles)
+    End Sub
 #End Region
 
 #Region "BulkOps Initialization"

@@ -3,6 +3,16 @@ Public Class BulkOpSplitCharge
 
     Private _gs As GlobalSettings
 
+    ''' <summary>The distances from the collars and the stemming length, in the project's units.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        InitializeComponent()
+        _gs = globalSettings
+        DistanceFromCollarTextbox.Units = New UUBase.Common.Math.Units.LengthConverter(1)
+        DistanceFromCollarTextbox.DisplayBaseUnits = globalSettings.ActiveProject.Metric
+        StemmingLengthTextbox.Units = New UUBase.Common.Math.Units.LengthConverter(1)
+        StemmingLengthTextbox.DisplayBaseUnits = globalSettings.ActiveProject.Metric
+    End Sub
+
     ''' <summary>
     ''' Writes both inputs as text into the global string map under the SplitCharge keys, with the
     ''' distances joined by ".".

@@ -1,5 +1,13 @@
 Partial Public Class BulkOpTreeViewDisplaySettings
     Inherits AbstractTreeBasedOptionsForm
+
+    ''' <summary>The options form showing the one section given.</summary>
+    Public Sub New(ByVal gs As GlobalSettings, ByVal section As BulkOpTreeViewDisplaySettingsSection)
+        MyBase.New(gs)
+        InitializeComponent()
+        _subSections.Add(section)
+        AddControls()
+    End Sub
     ''' <summary>
     ''' Builds the section for this context, operation and settings, then the form that shows it.
     ''' </summary>

@@ -11,6 +11,15 @@ Public Class BulkOpTreeViewDisplaySettingsSection
 
 #Region " Initialisation "
 
+    ''' <summary>The page of the bulk operation's display settings (its distance unit) for a scope and an operation.</summary>
+    Public Sub New(ByVal gs As GlobalSettings, ByVal context As BulkOpForm.ContextLevel, ByVal bulkOp As BulkOpForm.BulkOperation, ByVal settings As BulkOpForm.Settings)
+        MyBase.New(gs, settings)
+        InitializeComponent()
+        _contextLevel = context
+        _bulkOperation = bulkOp
+        InitializeControls()
+    End Sub
+
     ''' <summary>
     ''' Offers the tree levels above the current scope, plus the levels below the deepest one the
     ''' operation shows. A Scenario scope offers Project, Stope adds Scenario, and Ring adds Stope.
@@ -89,7 +98,7 @@ Public Class BulkOpTreeViewDisplaySettingsSection
     ''' Writes the chosen unit straight into the shared settings as soon as the selection changes.
     ''' </summary>
     Private Sub cmbMetric_distanceDebug_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        _settings.Metric = cmbUnitMeasure.SelectedEnumValue
+        DirectCast(_settings, BulkOpForm.Settings).Metric = cmbUnitMeasure.SelectedEnumValue
     End Sub
 
 #End Region

@@ -7,6 +7,12 @@ Public Class BulkSplitCharges
 
     Private _BulkOpSplitCharge As BulkOpSplitCharge
 
+    ''' <summary>Splits the checked holes' charges at the distances chosen in the operation's panel.</summary>
+    Public Sub New(scenario As Scenario, parameters As UserControl)
+        MyBase.New(scenario)
+        _BulkOpSplitCharge = DirectCast(parameters, BulkOpSplitCharge)
+    End Sub
+
 #End Region
 
 #Region " Override from AbstractBulkOp "

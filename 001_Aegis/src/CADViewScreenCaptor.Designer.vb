@@ -54,7 +54,7 @@ Partial Class CADViewScreenCaptor
         Me.CadViewport.HintWindowBackgroundColor = System.Drawing.Color.FromArgb(200, 220, 246)
         Me.CadViewport.HintWindowTextColor = System.Drawing.Color.FromArgb(60, 71, 85)
         Me.CadViewport.Name = "CadViewport"
-        Me.CadViewport.RenderingQuality = UU_CAD.CADViewportControl.CADRenderingQuality.High
+        Me.CadViewport.RenderingQuality = UU_CAD.CADViewportControl.CADRenderingQuality.HighQuality
         Me.CadViewport.SelectionMode = False
         Me.CadViewport.ShowBackfaceAsGray = False
         Me.CadViewport.ShowEdges = True

@@ -139,10 +139,10 @@ Public MustInherit Class CadViewItem : Inherits ReportItemWithContext : Implemen
     ' Releases up to 2021_2 get version 10, which still carries the per-type mesh records; later
     ' releases get the current version without them.
     Select Case saveAsReleaseVersion
-      Case Is <= calmeZo.Aegis.Base.Version.Release2021_2
+      Case Is <= calmeZo.Aegis.Base.Version.Aegis_2021_2
         ' releases prior to the conditional styles
         WriteVersion(10, outputStream, saveAsReleaseVersion)
-      Case Is > calmeZo.Aegis.Base.Version.Release2021_2
+      Case Is > calmeZo.Aegis.Base.Version.Aegis_2021_2
         WriteVersion(_CURRENT_BASE_VERSION, outputStream, saveAsReleaseVersion)
       Case Else
         Throw New VersionToWriteNotSupportedException(Me)
@@ -936,10 +936,10 @@ PropertyChanged:
     ' Styles are resolved over all project meshes, not only those returned by GetMeshes.
     Dim StyleElements = Aegis.Criteria.AegisMeshCriteriaFilter.CreateStyleDictionary(_project.GetAllMeshes(), WireframeRenderSettings.ConditionalStyles)
     For Each StyleElement In StyleElements
-      ' Hidden slices get the invisible style; WireframeStyle mode uses the overridden style, any
-      ' other mode the mesh's own ReportStyle.
+      ' Hidden slices get the invisible style; OverrideStyle mode uses the overridden style (the
+      ' style the settings' editors edit in that mode), the other mode the mesh's own ReportStyle.
       Dim PolyStyle As PolygonStyle = If(StyleElement.Value.SliceVisible,
-                        If(StyleElement.Value.SliceStyle.PolygonDisplayMode = Settings.New_Project_Settings.Misc._Settings_Objects.WireframeRenderSettings.PolygonOptions.DisplayMode.WireframeStyle,
+                        If(StyleElement.Value.SliceStyle.PolygonDisplayMode = Settings.New_Project_Settings.Misc._Settings_Objects.WireframeRenderSettings.PolygonOptions.DisplayMode.OverrideStyle,
                            StyleElement.Value.SliceStyle.OverriddenPolygonStyle,
                            StyleElement.Key.ReportStyle),
                         PolygonStyle.Invisible)
@@ -955,10 +955,10 @@ PropertyChanged:
     Dim styleElements = Aegis.Criteria.AegisPolylineCriteriaFilter.CreatePolylineStyleDictionary(_project.GetProjectPaths, PolylineRenderSettings.ConditionalStyles)
     For Each _styleElement In styleElements
 
-      ' Same rule as for meshes: hidden paths are invisible, PolylineStyle mode uses the
+      ' Same rule as for meshes: hidden paths are invisible, OverrideStyle mode uses the
       ' overridden style, otherwise the path's ReportStyle.
       Dim _polyStyle As LineStyle2 = If(_styleElement.Value.Visible,
-                        If(_styleElement.Value.Style.PolylineDisplayMode = Settings.New_Project_Settings.Misc._Settings_Objects.Polyline_Settings.PolylineConditionalStyle.PolylineOptions.DisplayMode.PolylineStyle,
+                        If(_styleElement.Value.Style.PolylineDisplayMode = Settings.New_Project_Settings.Misc._Settings_Objects.WireframeRenderSettings.PolylineOptions.DisplayMode.OverrideStyle,
                            _styleElement.Value.Style.OverriddenPolylineStyle,
                            _styleElement.Key.ReportStyle),
                         LineStyle2.Invisible)
@@ -973,10 +973,10 @@ PropertyChanged:
 
     Dim styleElements = Aegis.Criteria.PointCriteriaFilter.CreatePointStyleDictionary(GetPoints, PointRenderSettings.ConditionalStyles)
     For Each _styleElement In styleElements
-      ' Only points near the section plane are styled, using the overridden style in PointStyle
+      ' Only points near the section plane are styled, using the overridden style in OverrideStyle
       ' mode and otherwise the point's ReportDisplayStyle.
       Dim _pointStyle = If(_styleElement.Value.Visible,
-                        If(_styleElement.Value.Style.PointDisplayMode = Settings.New_Project_Settings.Misc._Settings_Objects.PointRenderSettings.PointConditionalStyle.PointOptions.DisplayMode.PointStyle,
+                        If(_styleElement.Value.Style.PointDisplayMode = Settings.New_Project_Settings.Misc._Settings_Objects.PointRenderSettings.PointOptions.DisplayMode.OverrideStyle,
                            _styleElement.Value.Style.OverriddenPointStyle,
                            _styleElement.Key.ReportDisplayStyle),
                         PointStyle.Invisible)

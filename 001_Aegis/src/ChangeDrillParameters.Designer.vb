@@ -148,46 +148,46 @@ Partial Class ChangeDrillParameters
 		'
 		Me.selectAllButton.BeginGroup = True
 		Me.selectAllButton.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-		Me.selectAllButton.Image = My.Resources.Icons.AEGIS_List_Select_All_32x32
+		Me.selectAllButton.Image = My.Resources.AEGIS_List_Select_All_32x32
 		Me.selectAllButton.Name = "selectAllButton"
 		Me.selectAllButton.SubItemsExpandWidth = 14
-		Me.SuperTooltip1.SetSuperTooltip(Me.selectAllButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectAllButton.SuperTooltip"), resources.GetString("selectAllButton.SuperTooltip1"), resources.GetString("selectAllButton.SuperTooltip2"), My.Resources.Icons.AEGIS_List_Select_All_32x32, CType(resources.GetObject("selectAllButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectAllButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		Me.SuperTooltip1.SetSuperTooltip(Me.selectAllButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectAllButton.SuperTooltip"), resources.GetString("selectAllButton.SuperTooltip1"), resources.GetString("selectAllButton.SuperTooltip2"), My.Resources.AEGIS_List_Select_All_32x32, CType(resources.GetObject("selectAllButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectAllButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
 		'
 		'selectNoneButton
 		'
-		Me.selectNoneButton.Image = My.Resources.Icons.AEGIS_List_Select_None_32x32
+		Me.selectNoneButton.Image = My.Resources.AEGIS_List_Select_None_32x32
 		Me.selectNoneButton.Name = "selectNoneButton"
 		Me.selectNoneButton.SubItemsExpandWidth = 14
-		Me.SuperTooltip1.SetSuperTooltip(Me.selectNoneButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectNoneButton.SuperTooltip"), resources.GetString("selectNoneButton.SuperTooltip1"), resources.GetString("selectNoneButton.SuperTooltip2"), My.Resources.Icons.AEGIS_List_Select_None_32x32, CType(resources.GetObject("selectNoneButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectNoneButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		Me.SuperTooltip1.SetSuperTooltip(Me.selectNoneButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectNoneButton.SuperTooltip"), resources.GetString("selectNoneButton.SuperTooltip1"), resources.GetString("selectNoneButton.SuperTooltip2"), My.Resources.AEGIS_List_Select_None_32x32, CType(resources.GetObject("selectNoneButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectNoneButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
 		resources.ApplyResources(Me.selectNoneButton, "selectNoneButton")
 		'
 		'selectBeforeButton
 		'
-		Me.selectBeforeButton.Image = My.Resources.Icons.AEGIS_List_Select_Above_32x32
+		Me.selectBeforeButton.Image = My.Resources.AEGIS_List_Select_Above_32x32
 		Me.selectBeforeButton.Name = "selectBeforeButton"
 		Me.selectBeforeButton.SubItemsExpandWidth = 14
-		Me.SuperTooltip1.SetSuperTooltip(Me.selectBeforeButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectBeforeButton.SuperTooltip"), resources.GetString("selectBeforeButton.SuperTooltip1"), resources.GetString("selectBeforeButton.SuperTooltip2"), My.Resources.Icons.AEGIS_List_Select_Above_32x32, CType(resources.GetObject("selectBeforeButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectBeforeButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		Me.SuperTooltip1.SetSuperTooltip(Me.selectBeforeButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectBeforeButton.SuperTooltip"), resources.GetString("selectBeforeButton.SuperTooltip1"), resources.GetString("selectBeforeButton.SuperTooltip2"), My.Resources.AEGIS_List_Select_Above_32x32, CType(resources.GetObject("selectBeforeButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectBeforeButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
 		'
 		'selectAfterButton
 		'
-		Me.selectAfterButton.Image = My.Resources.Icons.AEGIS_List_Select_Below_32x32
+		Me.selectAfterButton.Image = My.Resources.AEGIS_List_Select_Below_32x32
 		Me.selectAfterButton.Name = "selectAfterButton"
 		Me.selectAfterButton.SubItemsExpandWidth = 14
-		Me.SuperTooltip1.SetSuperTooltip(Me.selectAfterButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectAfterButton.SuperTooltip"), resources.GetString("selectAfterButton.SuperTooltip1"), resources.GetString("selectAfterButton.SuperTooltip2"), My.Resources.Icons.AEGIS_List_Select_Below_32x32, CType(resources.GetObject("selectAfterButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectAfterButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		Me.SuperTooltip1.SetSuperTooltip(Me.selectAfterButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectAfterButton.SuperTooltip"), resources.GetString("selectAfterButton.SuperTooltip1"), resources.GetString("selectAfterButton.SuperTooltip2"), My.Resources.AEGIS_List_Select_Below_32x32, CType(resources.GetObject("selectAfterButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectAfterButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
 		'
 		'selectEvenButton
 		'
-		Me.selectEvenButton.Image = My.Resources.Icons.AEGIS_List_EvenChecked_32x32
+		Me.selectEvenButton.Image = My.Resources.AEGIS_List_EvenChecked_32x32
 		Me.selectEvenButton.Name = "selectEvenButton"
 		Me.selectEvenButton.SubItemsExpandWidth = 14
-		Me.SuperTooltip1.SetSuperTooltip(Me.selectEvenButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectEvenButton.SuperTooltip"), resources.GetString("selectEvenButton.SuperTooltip1"), resources.GetString("selectEvenButton.SuperTooltip2"), My.Resources.Icons.AEGIS_List_EvenChecked_32x32, CType(resources.GetObject("selectEvenButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectEvenButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		Me.SuperTooltip1.SetSuperTooltip(Me.selectEvenButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectEvenButton.SuperTooltip"), resources.GetString("selectEvenButton.SuperTooltip1"), resources.GetString("selectEvenButton.SuperTooltip2"), My.Resources.AEGIS_List_EvenChecked_32x32, CType(resources.GetObject("selectEvenButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectEvenButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
 		'
 		'invertSelectionButton
 		'
-		Me.invertSelectionButton.Image = My.Resources.Icons.AEGIS_List_Invert_Selection_32x32
+		Me.invertSelectionButton.Image = My.Resources.AEGIS_List_Invert_Selection_32x32
 		Me.invertSelectionButton.Name = "invertSelectionButton"
 		Me.invertSelectionButton.SubItemsExpandWidth = 14
-		Me.SuperTooltip1.SetSuperTooltip(Me.invertSelectionButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("invertSelectionButton.SuperTooltip"), resources.GetString("invertSelectionButton.SuperTooltip1"), resources.GetString("invertSelectionButton.SuperTooltip2"), My.Resources.Icons.AEGIS_List_Invert_Selection_32x32, CType(resources.GetObject("invertSelectionButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("invertSelectionButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		Me.SuperTooltip1.SetSuperTooltip(Me.invertSelectionButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("invertSelectionButton.SuperTooltip"), resources.GetString("invertSelectionButton.SuperTooltip1"), resources.GetString("invertSelectionButton.SuperTooltip2"), My.Resources.AEGIS_List_Invert_Selection_32x32, CType(resources.GetObject("invertSelectionButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("invertSelectionButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
 		'
 		'RibbonBar1
 		'
@@ -219,26 +219,26 @@ Partial Class ChangeDrillParameters
 		'CopyRingPlanesButton
 		'
 		Me.CopyRingPlanesButton.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-		Me.CopyRingPlanesButton.Image = My.Resources.Icons.clipboard_copy_ringplane_32x32
+		Me.CopyRingPlanesButton.Image = My.Resources.clipboard_copy_ringplane_32x32
 		Me.CopyRingPlanesButton.Name = "CopyRingPlanesButton"
 		Me.CopyRingPlanesButton.SubItemsExpandWidth = 14
-		Me.SuperTooltip1.SetSuperTooltip(Me.CopyRingPlanesButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("CopyRingPlanesButton.SuperTooltip"), resources.GetString("CopyRingPlanesButton.SuperTooltip1"), resources.GetString("CopyRingPlanesButton.SuperTooltip2"), My.Resources.Icons.clipboard_copy_ringplane_32x32, CType(resources.GetObject("CopyRingPlanesButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("CopyRingPlanesButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		Me.SuperTooltip1.SetSuperTooltip(Me.CopyRingPlanesButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("CopyRingPlanesButton.SuperTooltip"), resources.GetString("CopyRingPlanesButton.SuperTooltip1"), resources.GetString("CopyRingPlanesButton.SuperTooltip2"), My.Resources.clipboard_copy_ringplane_32x32, CType(resources.GetObject("CopyRingPlanesButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("CopyRingPlanesButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
 		'
 		'FixedPivotSettingsButton
 		'
 		Me.FixedPivotSettingsButton.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-		Me.FixedPivotSettingsButton.Image = My.Resources.Icons.fixed_pivots_24x24
+		Me.FixedPivotSettingsButton.Image = My.Resources.fixed_pivots_24x24
 		Me.FixedPivotSettingsButton.Name = "FixedPivotSettingsButton"
 		Me.FixedPivotSettingsButton.SubItemsExpandWidth = 14
-		Me.SuperTooltip1.SetSuperTooltip(Me.FixedPivotSettingsButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("FixedPivotSettingsButton.SuperTooltip"), resources.GetString("FixedPivotSettingsButton.SuperTooltip1"), resources.GetString("FixedPivotSettingsButton.SuperTooltip2"), My.Resources.Icons.fixed_pivots_24x24, CType(resources.GetObject("FixedPivotSettingsButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("FixedPivotSettingsButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		Me.SuperTooltip1.SetSuperTooltip(Me.FixedPivotSettingsButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("FixedPivotSettingsButton.SuperTooltip"), resources.GetString("FixedPivotSettingsButton.SuperTooltip1"), resources.GetString("FixedPivotSettingsButton.SuperTooltip2"), My.Resources.fixed_pivots_24x24, CType(resources.GetObject("FixedPivotSettingsButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("FixedPivotSettingsButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
 		'
 		'OffsetModeButton
 		'
 		Me.OffsetModeButton.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-		Me.OffsetModeButton.Image = My.Resources.Icons.offset_32x32
+		Me.OffsetModeButton.Image = My.Resources.offset_32x32
 		Me.OffsetModeButton.Name = "OffsetModeButton"
 		Me.OffsetModeButton.SubItemsExpandWidth = 14
-		Me.SuperTooltip1.SetSuperTooltip(Me.OffsetModeButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("OffsetModeButton.SuperTooltip"), resources.GetString("OffsetModeButton.SuperTooltip1"), resources.GetString("OffsetModeButton.SuperTooltip2"), My.Resources.Icons.offset_48x48, CType(resources.GetObject("OffsetModeButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("OffsetModeButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		Me.SuperTooltip1.SetSuperTooltip(Me.OffsetModeButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("OffsetModeButton.SuperTooltip"), resources.GetString("OffsetModeButton.SuperTooltip1"), resources.GetString("OffsetModeButton.SuperTooltip2"), My.Resources.offset_48x48, CType(resources.GetObject("OffsetModeButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("OffsetModeButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
 		'
 		'RibbonBar2
 		'
@@ -273,11 +273,11 @@ Partial Class ChangeDrillParameters
 		'PrintButton
 		'
 		Me.PrintButton.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-		Me.PrintButton.Image = My.Resources.Icons.print_32x32
+		Me.PrintButton.Image = My.Resources.print_32x32
 		Me.PrintButton.Name = "PrintButton"
 		Me.PrintButton.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.PrintMenuItem, Me.CopyToClipboardMenuItem})
 		Me.PrintButton.SubItemsExpandWidth = 14
-		Me.SuperTooltip1.SetSuperTooltip(Me.PrintButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("PrintButton.SuperTooltip"), resources.GetString("PrintButton.SuperTooltip1"), resources.GetString("PrintButton.SuperTooltip2"), My.Resources.Icons.print_32x32, CType(resources.GetObject("PrintButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("PrintButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		Me.SuperTooltip1.SetSuperTooltip(Me.PrintButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("PrintButton.SuperTooltip"), resources.GetString("PrintButton.SuperTooltip1"), resources.GetString("PrintButton.SuperTooltip2"), My.Resources.print_32x32, CType(resources.GetObject("PrintButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("PrintButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
 		'
 		'PrintMenuItem
 		'
@@ -339,37 +339,37 @@ Partial Class ChangeDrillParameters
 		'
 		'ButtonItem5
 		'
-		Me.ButtonItem5.Image = My.Resources.Icons.AEGIS_List_EvenChecked_32x32
+		Me.ButtonItem5.Image = My.Resources.AEGIS_List_EvenChecked_32x32
 		Me.ButtonItem5.Name = "ButtonItem5"
 		Me.ButtonItem5.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ButtonItem3})
 		Me.ButtonItem5.SubItemsExpandWidth = 14
-		Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItem5, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonItem5.SuperTooltip"), resources.GetString("ButtonItem5.SuperTooltip1"), resources.GetString("ButtonItem5.SuperTooltip2"), My.Resources.Icons.AEGIS_List_EvenChecked_32x32, CType(resources.GetObject("ButtonItem5.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonItem5.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItem5, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonItem5.SuperTooltip"), resources.GetString("ButtonItem5.SuperTooltip1"), resources.GetString("ButtonItem5.SuperTooltip2"), My.Resources.AEGIS_List_EvenChecked_32x32, CType(resources.GetObject("ButtonItem5.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonItem5.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
 		'
 		'ButtonItem3
 		'
-		Me.ButtonItem3.Image = My.Resources.Icons.AEGIS_List_Select_Above_32x32
+		Me.ButtonItem3.Image = My.Resources.AEGIS_List_Select_Above_32x32
 		Me.ButtonItem3.Name = "ButtonItem3"
 		Me.ButtonItem3.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ButtonItem2})
 		Me.ButtonItem3.SubItemsExpandWidth = 14
-		Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItem3, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonItem3.SuperTooltip"), resources.GetString("ButtonItem3.SuperTooltip1"), resources.GetString("ButtonItem3.SuperTooltip2"), My.Resources.Icons.AEGIS_List_Select_Above_32x32, CType(resources.GetObject("ButtonItem3.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonItem3.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItem3, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonItem3.SuperTooltip"), resources.GetString("ButtonItem3.SuperTooltip1"), resources.GetString("ButtonItem3.SuperTooltip2"), My.Resources.AEGIS_List_Select_Above_32x32, CType(resources.GetObject("ButtonItem3.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonItem3.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
 		'
 		'ButtonItem2
 		'
-		Me.ButtonItem2.Image = My.Resources.Icons.AEGIS_List_Select_None_32x32
+		Me.ButtonItem2.Image = My.Resources.AEGIS_List_Select_None_32x32
 		Me.ButtonItem2.Name = "ButtonItem2"
 		Me.ButtonItem2.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ButtonItem1})
 		Me.ButtonItem2.SubItemsExpandWidth = 14
-		Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItem2, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonItem2.SuperTooltip"), resources.GetString("ButtonItem2.SuperTooltip1"), resources.GetString("ButtonItem2.SuperTooltip2"), My.Resources.Icons.AEGIS_List_Select_None_32x32, CType(resources.GetObject("ButtonItem2.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonItem2.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItem2, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonItem2.SuperTooltip"), resources.GetString("ButtonItem2.SuperTooltip1"), resources.GetString("ButtonItem2.SuperTooltip2"), My.Resources.AEGIS_List_Select_None_32x32, CType(resources.GetObject("ButtonItem2.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonItem2.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
 		resources.ApplyResources(Me.ButtonItem2, "ButtonItem2")
 		'
 		'ButtonItem1
 		'
 		Me.ButtonItem1.BeginGroup = True
 		Me.ButtonItem1.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-		Me.ButtonItem1.Image = My.Resources.Icons.AEGIS_List_Select_All_32x32
+		Me.ButtonItem1.Image = My.Resources.AEGIS_List_Select_All_32x32
 		Me.ButtonItem1.Name = "ButtonItem1"
 		Me.ButtonItem1.SubItemsExpandWidth = 14
-		Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItem1, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonItem1.SuperTooltip"), resources.GetString("ButtonItem1.SuperTooltip1"), resources.GetString("ButtonItem1.SuperTooltip2"), My.Resources.Icons.AEGIS_List_Select_All_32x32, CType(resources.GetObject("ButtonItem1.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonItem1.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+		Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItem1, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonItem1.SuperTooltip"), resources.GetString("ButtonItem1.SuperTooltip1"), resources.GetString("ButtonItem1.SuperTooltip2"), My.Resources.AEGIS_List_Select_All_32x32, CType(resources.GetObject("ButtonItem1.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonItem1.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
 		'
 		'ChangeDrillParameters
 		'

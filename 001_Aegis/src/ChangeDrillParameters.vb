@@ -19,8 +19,59 @@ Public Class ChangeDrillParameters
 	Private savedDrill As UUBase.Common.Core.DrillRig
 	Private parametersChanged As Boolean
 	Private windowClosed As Boolean
+	Private _ringSet As RingSet
 
 #End Region
+
+	''' <summary>
+	''' Re-drills the checked rings of the active ring set with the drilling parameters set in the form. The
+	''' rings, their parameters, edit states and pivoting regions, the scenario's blasts and the project's
+	''' comparisons are kept as they are now, and come back if the form is cancelled. All rings are checked at
+	''' first when selectAll, else the active ring.
+	''' </summary>
+	Public Sub New(globalSettings As GlobalSettings, selectAll As Boolean)
+		MyBase.New(globalSettings)
+		InitializeComponent()
+
+		Dim ringSet As RingSet = _global.ActiveProject.ActiveScenario.ActiveRingSet
+		_ringSet = ringSet
+		selectedRing = ringSet.SelectedRing
+		savedRingState = New Dictionary(Of RingEntity, Tuple(Of UUBase.Common.Core.Ring, DrillingParameters, RingEntity.EditStates, PivotingRegion2))
+		For Each ringEntity As RingEntity In ringSet.RingEntities
+			savedRingState.Add(ringEntity, Tuple.Create(ringEntity.Ring?.Clone(), ringEntity.DrillingParameters?.Clone(), ringEntity.EditState, ringEntity.PivotingRegion?.Clone()))
+		Next
+		blastsDeleted = New List(Of Blast)(_global.ActiveProject.ActiveScenario.Blasts)
+		savedComparisons = New List(Of Comparison)(_global.ActiveProject.Comparisons)
+
+		IndeterminateDrillingParametersControl1.DisplayBaseUnits = _global.ActiveProject.Metric
+		IndeterminateDrillingParametersControl1.Drill = ringSet.Drill
+		ringSelectionControl.RingSet = ringSet
+		ringSelectionControl.SelectedRing = selectedRing
+		ringSelectionControl.MarkRingsAsEdited(Function(r As RingEntity) r.EditState <> 0 And r.EditState <> RingEntity.EditStates.SlotPlacement)
+		ringSelectionControl.MarkRingsAsSurveyed()
+		ringSelectionControl.MarkBlastRings()
+		ringSelectionControl.MarkRingsAsLocked()
+		AddHandler ringSelectionControl.Rings.CollectionChanged, AddressOf ringSelectionControl_RingsChanged
+		AddHandler ringSelectionControl.SelectedRingChanged, AddressOf ringSelectionControl_SelectedRingChanged
+		AddHandler ringSet.PropertyChanged, AddressOf ActiveRingSet_PropertyChanged
+		AddHandler Me.FormClosing, AddressOf ChangeDrillParameters_FormClosing
+		AddHandler Me.HelpButtonClicked, AddressOf ChangeDrillParameters_HelpButtonClicked
+		If selectAll Then
+			ringSelectionControl.SelectAll()
+		Else
+			ringSelectionControl.SelectActiveRing()
+		End If
+		ApplyButton.Enabled = ringSelectionControl.Rings.Count > 0
+	End Sub
+
+	Private Sub ActiveRingSet_PropertyChanged(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
+		If e.PropertyName = RingSet.SELECTED_RING_PROPERTY_IDENTIFIER Then ActiveRingSet_SelectedRingChanged(sender, e)
+	End Sub
+
+	Protected Overrides Sub OnFormClosed(e As FormClosedEventArgs)
+		RemoveHandler _ringSet.PropertyChanged, AddressOf ActiveRingSet_PropertyChanged
+		MyBase.OnFormClosed(e)
+	End Sub
 
 #Region " Events "
 

@@ -13,6 +13,26 @@ Public Class ChangeDrillsAngularConvention : Inherits ChildFormSuperClass
     Private _notation As ConventionNotation
     Private _drillRig As UUBase.Common.Core.DrillRig
 
+    ''' <summary>The drill rig's rotation or dump convention, chosen among the program's conventions of that kind.</summary>
+    Public Sub New(globalSettings As GlobalSettings, drillRig As UUBase.Common.Core.DrillRig, notation As ConventionNotation)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _drillRig = drillRig
+        _notation = notation
+        Dim current As AngularConverter
+        If notation = ConventionNotation.Rotation Then
+            cbo_rotation_conventions.Initialize(globalSettings.RotationConventions)
+            current = drillRig.RotationAngularConvention
+        Else
+            cbo_rotation_conventions.Initialize(globalSettings.DumpConventions)
+            current = drillRig.DumpAngularConvention
+        End If
+        If current IsNot Nothing Then
+            cbo_rotation_conventions.SelectedConvention = current
+            UpdateControl(current)
+        End If
+    End Sub
+
     Private Sub UpdateControl(ByVal angularConverter As AngularConverter)
         With angularConverter
             Me.NorthAngleBox.Prefix = .NorthAxisPrefix

@@ -7,6 +7,12 @@ Public Class ChangeHoleDiameters
 
     Private _bulkOpChangeHoleDiameter As BulkOpChangeHoleDiameter
 
+    ''' <summary>Gives the checked holes the diameter chosen in the operation's panel.</summary>
+    Public Sub New(scenario As Scenario, parameters As UserControl)
+        MyBase.New(scenario)
+        _bulkOpChangeHoleDiameter = DirectCast(parameters, BulkOpChangeHoleDiameter)
+    End Sub
+
 #End Region
 
 #Region " Overrides from AbstractBulkOp "

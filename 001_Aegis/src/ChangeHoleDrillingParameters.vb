@@ -18,6 +18,40 @@ Public Class ChangeHoleDrillingParameters
     ''' </summary>
     Private _okClicked As Boolean
 
+    ''' <summary>
+    ''' The drilling parameters of the active hole of the active ring set's selected ring: extend to breakthrough,
+    ''' ignore contacts, offset to contact, maximum length and diameter. Each change re-drills the hole; the
+    ''' values it had come back unless the form is closed with OK.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _ringEntityViewModel = _global.ActiveProject.ActiveScenario.ActiveRingSet.SelectedRing
+        _dp = _global.InteractionObject.ActiveHole(False)
+        If _dp IsNot Nothing Then
+            _Radius = _dp.Radius
+            _DrillingParameters = _dp.DrillingParameters?.Clone()
+        End If
+        Dim parameters As UUBase.RingGeneration.DrillingParameters = If(_DrillingParameters, _ringEntityViewModel?.DrillingParameters)
+        If parameters IsNot Nothing Then
+            _ExtendHoleToBreakthrough = parameters.ExtendToBreakthrough
+            _IgnoreContacts = parameters.IgnoreContacts
+            _OffsetToContact = parameters.OffsetToContact
+            _MaxHoleLength = parameters.MaxHoleLength
+        End If
+        For Each textbox In {UnitTxt_CoreConactOffset, UnitTxtMaxHoleLength}
+            textbox.Units = New UUBase.Common.Math.Units.LengthConverter(1)
+            textbox.DisplayBaseUnits = _global.ActiveProject.Metric
+        Next
+        Chk_ExtendToBreakthrough.Checked = _ExtendHoleToBreakthrough
+        Chk_IgnoreContacts.Checked = _IgnoreContacts
+        UnitTxt_CoreConactOffset.Value = _OffsetToContact
+        UnitTxtMaxHoleLength.Value = _MaxHoleLength
+        LoadHoleDiameters()
+        AddHandler Me.FormClosing, AddressOf ChangeHoleDrillingParameters_FormClosing
+        AddHandler Me.HelpButtonClicked, AddressOf ChangeHoleDrillingParameters_HelpButtonClicked
+    End Sub
+
     Public Const PI_EXTEND_TO_BREAKTHROUGH As String = "ExtendHoleToBreakthrough"
     Private _ExtendHoleToBreakthrough As Boolean = True
     Public Property ExtendHoleToBreakthrough As Boolean
@@ -143,11 +177,11 @@ Public Class ChangeHoleDrillingParameters
 
     End Sub
 
-    Private Sub Chk_ExtendToBreakthrough_CheckValueChanged(sender As Object, e As System.EventArgs) Handles Chk_ExtendToBreakthrough.CheckValueChanged
+    Private Sub Chk_ExtendToBreakthrough_CheckValueChanged(sender As Object, e As System.EventArgs) Handles Chk_ExtendToBreakthrough.CheckedChanged
         Me.ExtendHoleToBreakthrough = Chk_ExtendToBreakthrough.Checked
     End Sub
 
-    Private Sub Chk_IgnoreContacts_CheckValueChanged(sender As Object, e As System.EventArgs) Handles Chk_IgnoreContacts.CheckValueChanged
+    Private Sub Chk_IgnoreContacts_CheckValueChanged(sender As Object, e As System.EventArgs) Handles Chk_IgnoreContacts.CheckedChanged
         Me.IgnoreContacts = Chk_IgnoreContacts.Checked
     End Sub
 

@@ -20,6 +20,45 @@ Public Class ChangeLoadingParameters
     Private _isApplying As Boolean
     Private _wasClosed As Boolean
 
+    ''' <summary>
+    ''' Reloads the checked rings of the active ring set with the loading parameters set in the form. The rings,
+    ''' their loading parameters and edit states, the scenario's blasts and the project's comparisons come back if
+    ''' the form is cancelled. All rings are checked at first when selectAll, else the active ring.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, selectAll As Boolean)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+
+        Dim ringSet As RingSet = _global.ActiveProject.ActiveScenario.ActiveRingSet
+        _initialSelectedRing = ringSet.SelectedRing
+        _initialBlasts = New List(Of Blast)(_global.ActiveProject.ActiveScenario.Blasts)
+        _initialComparisons = New List(Of Comparison)(_global.ActiveProject.Comparisons)
+        _originalRingProperties = New Dictionary(Of RingEntity, Tuple(Of Ring, UUBase.RingGeneration.LoadingParameters, RingEntity.EditStates))
+        For Each r As RingEntity In ringSet.RingEntities
+            _originalRingProperties.Add(r, Tuple.Create(r.Ring?.Clone(), r.LoadingParameters?.Clone(), r.EditState))
+        Next
+
+        IndeterminateLoadingParametersControl1.DisplayBaseUnits = _global.ActiveProject.Metric
+        IndeterminateLoadingParametersControl1.ExplosiveProvider = _global.ExplosiveProvider
+        ringSelectionControl.RingSet = ringSet
+        ringSelectionControl.SelectedRing = _initialSelectedRing
+        ringSelectionControl.MarkRingsAsEdited(Function(r) (r.EditState <> RingEntity.EditStates.Unedited) _
+            And (r.EditState <> RingEntity.EditStates.Holes) And (r.EditState <> RingEntity.EditStates.SlotPlacement))
+        ringSelectionControl.MarkRingsAsSurveyed()
+        ringSelectionControl.MarkBlastRings()
+        AddHandler ringSelectionControl.Rings.CollectionChanged, AddressOf rings_RowChanged
+        AddHandler IndeterminateLoadingParametersControl1.ParametersChanged, AddressOf LoadingParameters_Changed
+        AddHandler ringsGroupBox.Click, AddressOf ringsGroupBox_Click
+        AddHandler Me.HelpButtonClicked, AddressOf SuperTooltip1_BeforeTooltipDisplay
+        If selectAll Then
+            ringSelectionControl.SelectAll()
+        Else
+            ringSelectionControl.SelectActiveRing()
+        End If
+        _isInitialised = True
+        ApplyButton.Enabled = _thereAreChanges
+    End Sub
+
     Private Sub LoadingParameters_Changed(ByVal sender As Object, ByVal e As System.EventArgs)
         ApplyButton.Enabled = True
         _thereAreChanges = True
@@ -109,7 +148,7 @@ Public Class ChangeLoadingParameters
         ' Any edit state other than these four counts as a manual edit that a reload would
         ' discard.
         Dim manualEditedRings = ringSelectionControl.Rings.Where(Function(r) (r.EditState <> RingEntity.EditStates.SurveyedHolesImported) _
-                                                               And (r.EditState <> RingEntity.EditStates.Unknown) _
+                                                               And (r.EditState <> RingEntity.EditStates.Unedited) _
                                                                And (r.EditState <> RingEntity.EditStates.SlotPlacement) _
                                                                And (r.EditState <> RingEntity.EditStates.Holes))
 
@@ -142,7 +181,7 @@ Public Class ChangeLoadingParameters
                 End If
             Next
             ringSelectionControl.ClearMarkings()
-            ringSelectionControl.MarkRingsAsEdited(Function(r) (r.EditState <> RingEntity.EditStates.Unknown) _
+            ringSelectionControl.MarkRingsAsEdited(Function(r) (r.EditState <> RingEntity.EditStates.Unedited) _
                                                                    And (r.EditState <> RingEntity.EditStates.SlotPlacement) _
                                                                    And (r.EditState <> RingEntity.EditStates.Holes))
             ringSelectionControl.MarkRingsAsSurveyed()

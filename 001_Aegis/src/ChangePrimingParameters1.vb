@@ -17,7 +17,7 @@ Imports UUBase.RingGeneration
 
 Public Class ChangePrimingParameters1
 
-    Private ReadOnly logger As ILogger = ApplicationLogging.CreateLogger(Of ChangePrimingParameters1)()
+    Private ReadOnly logger As ILogger = calmeZo.Utilities.Logging.LogManager.GetLogger(Of ChangePrimingParameters1)()
 
     Private editingRing1 As RingEntity
     Private blastsReloadList As List(Of Blast)
@@ -44,6 +44,46 @@ Public Class ChangePrimingParameters1
     Private blastInvalidationCancelled As Boolean = False
 
     Private activeBlast As Blast
+
+    ''' <summary>
+    ''' Re-primes the checked rings of the active ring set with the priming parameters set in the form. The rings,
+    ''' their priming parameters and edit states, the scenario's blasts and the project's comparisons come back if
+    ''' the form is cancelled. All rings are checked at first when selectAll, else the active ring.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, selectAll As Boolean)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+
+        Dim ringSet As RingSet = ActiveProject.ActiveScenario.ActiveRingSet
+        editingRing1 = ringSet.SelectedRing
+        blastsReloadList = New List(Of Blast)(ActiveProject.ActiveScenario.Blasts)
+        comparisonsReloadList = New List(Of Comparison)(ActiveProject.Comparisons)
+        m_geometry = New Dictionary(Of RingEntity, Tuple(Of Ring, PrimingParameters, RingEntity.EditStates))
+        For Each r As RingEntity In ringSet.RingEntities
+            If r.Ring IsNot Nothing AndAlso r.PrimingParameters IsNot Nothing Then
+                m_geometry.Add(r, Tuple.Create(r.Ring.Clone(), r.PrimingParameters.Clone(), r.EditState))
+            End If
+        Next
+
+        IndeterminatePrimingParametersControl1.DisplayBaseUnits = ActiveProject.Metric
+        IndeterminatePrimingParametersControl1.PrimerProvider = _global.PrimerProvider
+        IndeterminatePrimingParametersControl1.DetonatorProvider = _global.DetonatorProvider
+        ringSelectionControl.RingSet = ringSet
+        ringSelectionControl.SelectedRing = editingRing1
+        ringSelectionControl.MarkRingsAsEdited(Function(r) r.EditState = RingEntity.EditStates.Primers)
+        ringSelectionControl.MarkRingsAsSurveyed()
+        ringSelectionControl.MarkBlastRings()
+        AddHandler ringSelectionControl.Rings.CollectionChanged, AddressOf ringSelectionControl_Rings_CollectionChanged
+        AddHandler IndeterminatePrimingParametersControl1.ParametersChanged, AddressOf IndeterminatePrimingParametersControl_PrimingParameterChanged
+        AddHandler Me.FormClosing, AddressOf ChangePrimingParameters_FormClosing
+        AddHandler Me.HelpButtonClicked, AddressOf ChangePrimingParameters_HelpButtonClicked
+        If selectAll Then
+            ringSelectionControl.SelectAll()
+        Else
+            ringSelectionControl.SelectActiveRing()
+        End If
+        ApplyButton.Enabled = applyEnabled
+    End Sub
 
 #Region "Change prime point"
 
@@ -90,7 +130,7 @@ Public Class ChangePrimingParameters1
         cancelTokenSource = New CancellationTokenSource()
         Dim success As Boolean = False
 
-        InteractionObject.EventSuppressionBegin(ProjectInteractionObject.SupppresionEventType.PrimingPointPropertyChanged Or ProjectInteractionObject.SupppresionEventType.PrimingPointCollectionChanged)
+        _global.InteractionObject.EventSuppressionBegin(ProjectInteractionObject.SupppresionEventType.PrimingPointPropertyChanged Or ProjectInteractionObject.SupppresionEventType.PrimingPointCollectionChanged)
 
         ' The flag written by the worker is read only after Join, which makes the write
         ' visible to this thread.
@@ -102,7 +142,7 @@ Public Class ChangePrimingParameters1
         cancelTokenSource = Nothing
 
         ' Ended before RestoreRings, which starts its own suppression.
-        InteractionObject.EventSupprssionEndAll()
+        _global.InteractionObject.EventSupprssionEndAll()
 
         If Not success Then
             RestoreRings(ringSelectionControl.Rings)
@@ -144,7 +184,7 @@ Public Class ChangePrimingParameters1
 
             ' VB "/" divides as Double, so Ceiling rounds up, e.g. 8 processors give ceil(16 /
             ' 3) = 6 threads and 1 processor gives 1.
-            Dim threadCount As Integer = Convert.ToInt32(Math.Ceiling((Environment.ProcessorCount * 2) / 3))
+            Dim threadCount As Integer = Convert.ToInt32(System.Math.Ceiling((Environment.ProcessorCount * 2) / 3))
 
             Dim po As New System.Threading.Tasks.ParallelOptions() With {.MaxDegreeOfParallelism = threadCount, .CancellationToken = ct.Token}
 
@@ -403,7 +443,7 @@ Public Class ChangePrimingParameters1
     ''' same snapshot can be used again by a later restore.
     ''' </summary>
     Private Sub RestoreRings(ByRef rings As IEnumerable(Of RingEntity))
-        InteractionObject.EventSuppressionBegin(ProjectInteractionObject.SupppresionEventType.PrimingPointPropertyChanged Or ProjectInteractionObject.SupppresionEventType.PrimingPointCollectionChanged)
+        _global.InteractionObject.EventSuppressionBegin(ProjectInteractionObject.SupppresionEventType.PrimingPointPropertyChanged Or ProjectInteractionObject.SupppresionEventType.PrimingPointCollectionChanged)
 
         For Each ring As RingEntity In rings
             If m_geometry.ContainsKey(ring) Then
@@ -414,7 +454,7 @@ Public Class ChangePrimingParameters1
             End If
         Next
 
-        InteractionObject.EventSupprssionEndAll()
+        _global.InteractionObject.EventSupprssionEndAll()
     End Sub
 
     Private Sub selectNoneButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles selectNoneButton.Click

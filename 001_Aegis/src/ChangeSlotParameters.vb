@@ -10,6 +10,15 @@ Public Class ChangeSlotParameters
     Private oldSlotParameters As SlotParameters
     Private apply_clicked, values_changed As Boolean
 
+    ''' <summary>The slot parameters of the ring (a ring in no blast); Cancel gives back those it had.</summary>
+    Public Sub New(globalSettings As GlobalSettings, ring As RingEntity)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        Me.ring = ring
+        InitForm()
+        AddHandler Me.Load, AddressOf ChangeSlotParameters_Load
+    End Sub
+
     Private Sub ChangeSlotParameters_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ApplyHasBeenClicked()
     End Sub

@@ -25,6 +25,15 @@ Public Class ChargeGridBindingRow
     Public ReadOnly Property AssociatedHole As Hole
     Public ReadOnly Property AssociatedRingEntity As RingEntity
 
+    ''' <summary>The row of a charge of a hole of the ring, and of the slot the hole belongs to (Nothing when none).</summary>
+    Public Sub New(charge As Charge, hole As Hole, ringEntity As RingEntity, slot As Slot)
+        _AssociatedCharge = charge
+        _AssociatedHole = hole
+        _AssociatedRingEntity = ringEntity
+        _AssociatedSlot = slot
+        UpdateChargeRowProperties()
+    End Sub
+
     ''' <summary>
     ''' Every PI_ constant comes from NameOf, so it matches its property name exactly. That keeps
     ''' the PropertyChanged names and the read-only list in step with any rename.

@@ -30,6 +30,29 @@ Public Class ChargeGridContextMenu
 
   Public Property AllowEdit As Boolean
 
+  ''' <summary>The menu of the charges table: copy, the edits of the selected charges and the view of their explosive.</summary>
+  Public Sub New(allowEdit As Boolean)
+    Me.AllowEdit = allowEdit
+    _copy = MenuEntry(My.Resources.UI_Strings.str_Charge_Grid_Copy, AddressOf OnCopyPressed)
+    _updateLabel = New LabelItem(String.Empty, My.Resources.UI_Strings.str_Charge_Grid_Update) With {.BeginGroup = True, .FontBold = True}
+    _delete = MenuEntry(My.Resources.UI_Strings.str_Charge_Grid_Delete, AddressOf OnDeletePressed)
+    _updateCollar = MenuEntry(My.Resources.UI_Strings.str_Charge_Collar, AddressOf OnUpdateCollarPressed)
+    _updateToe = MenuEntry(My.Resources.UI_Strings.str_Charge_Grid_Toe, AddressOf OnUpdateToePressed)
+    _updateLength = MenuEntry(My.Resources.UI_Strings.str_Charge_Grid_Length, AddressOf OnUpdateLengthPressed)
+    _updateDiameter = MenuEntry(My.Resources.UI_Strings.str_Charge_Grid_Diameter, AddressOf OnUpdateDiameterPressed)
+    _updateExplosive = MenuEntry(My.Resources.UI_Strings.str_Charge_Grid_Explosive, AddressOf OnUpdateExplosivePressed)
+    _updateBlast = New ButtonItem(String.Empty, My.Resources.UI_Strings.str_Charge_Grid_Blast)
+    _viewLabel = New LabelItem(String.Empty, My.Resources.UI_Strings.str_Charge_Grid_View) With {.BeginGroup = True, .FontBold = True}
+    _viewExplosive = MenuEntry(My.Resources.UI_Strings.str_Charge_Grid_Explosive, AddressOf OnViewSelectedExplosivePressed)
+    SubItems.AddRange({_copy, _updateLabel, _delete, _updateCollar, _updateToe, _updateLength, _updateDiameter, _updateExplosive, _updateBlast, _viewLabel, _viewExplosive})
+  End Sub
+
+  Private Shared Function MenuEntry(text As String, handler As EventHandler) As ButtonItem
+    Dim entry As New ButtonItem(String.Empty, text)
+    AddHandler entry.Click, handler
+    Return entry
+  End Function
+
 
   ''' <summary>
   ''' Menu items are rebuilt and enabled first, then Popup decides edit visibility and may return
@@ -45,33 +68,31 @@ Public Class ChargeGridContextMenu
     Dim noneItem As ButtonItem
     Dim newBlastItem As ButtonItem
 
-    If k.agb.awqb(592) Then
-      ' The submenu is rebuilt on every show; without clearing, blast entries from earlier shows
-      ' would pile up.
-      _updateBlast.SubItems.Clear()
-      noneItem = New ButtonItem(k.agb.awqd(27292), My.Resources.UI_Strings.str_None1)
-      AddHandler noneItem.Click, AddressOf OnUpdateBlastToNonePressed
-      _updateBlast.SubItems.Add(noneItem)
-      If (scenario?.Blasts IsNot Nothing) Then
-        For Each blastItem In scenario.Blasts
-          Dim _n = New ButtonItem(blastItem.Id, blastItem.Id)
-          ' Only the first blast starts a group, which puts a separator between "None" and the
-          ' blast list.
-          If blastItem Is scenario.Blasts.First() Then
-            _n.BeginGroup = True
-          End If
-          ' The handler gets the clicked ButtonItem as sender, and its Tag is the only link to the
-          ' chosen blast.
-          _n.Tag = blastItem
-          AddHandler _n.Click, AddressOf OnUpdateBlastPressed
-          _updateBlast.SubItems.Add(_n)
-        Next
-      End If
-      newBlastItem = New ButtonItem(k.agb.awqd(27296), My.Resources.UI_Strings.str_New_Blast)
-      newBlastItem.BeginGroup = True
-      AddHandler newBlastItem.Click, AddressOf OnUpdateNewBlastPressed
-      _updateBlast.SubItems.Add(newBlastItem)
+    ' The submenu is rebuilt on every show; without clearing, blast entries from earlier shows
+    ' would pile up.
+    _updateBlast.SubItems.Clear()
+    noneItem = New ButtonItem(k.agb.awqd(27292), My.Resources.UI_Strings.str_None1)
+    AddHandler noneItem.Click, AddressOf OnUpdateBlastToNonePressed
+    _updateBlast.SubItems.Add(noneItem)
+    If (scenario?.Blasts IsNot Nothing) Then
+      For Each blastItem In scenario.Blasts
+        Dim _n = New ButtonItem(blastItem.Id, blastItem.Id)
+        ' Only the first blast starts a group, which puts a separator between "None" and the
+        ' blast list.
+        If blastItem Is scenario.Blasts.First() Then
+          _n.BeginGroup = True
+        End If
+        ' The handler gets the clicked ButtonItem as sender, and its Tag is the only link to the
+        ' chosen blast.
+        _n.Tag = blastItem
+        AddHandler _n.Click, AddressOf OnUpdateBlastPressed
+        _updateBlast.SubItems.Add(_n)
+      Next
     End If
+    newBlastItem = New ButtonItem(k.agb.awqd(27296), My.Resources.UI_Strings.str_New_Blast)
+    newBlastItem.BeginGroup = True
+    AddHandler newBlastItem.Click, AddressOf OnUpdateNewBlastPressed
+    _updateBlast.SubItems.Add(newBlastItem)
   End Sub
 
   Private Sub SetExplosiveItem(singleExplosiveSelected As Boolean)
@@ -82,7 +103,6 @@ Public Class ChargeGridContextMenu
   End Sub
 
   Public Overrides Sub Popup(p As Point, grid_panel As GridPanel)
-    If Not k.agb.awqb(596) Then Exit Sub
     If grid_panel Is Nothing Then Exit Sub
     Dim enable = True
     ' Edit items stay enabled only if every selected charge row has BlastId < 0 and no slot. An

@@ -23,6 +23,28 @@ Public Class ChargeGridViewModel
     Private ReadOnly _actions As List(Of ICommandExecutor)
     Private ReadOnly _interactionObject As ProjectInteractionObject
 
+    ''' <summary>
+    ''' The charges of the settings' active ring: the rows are built again when the project, the ring,
+    ''' its holes or charges change, and the blasts shown when the scenario's blasts change.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        _globalSettings = globalSettings
+        _actions = New List(Of ICommandExecutor)
+        _interactionObject = globalSettings?.InteractionObject
+        If _interactionObject Is Nothing Then Return
+        AddHandler _interactionObject.ActiveProjectChanged, AddressOf UpdateGridSettings
+        AddHandler _interactionObject.ActiveRingChanged, AddressOf OnObservedCollectionChanged
+        AddHandler _interactionObject.ActiveHoleChanged, AddressOf OnActiveHoleChanged
+        AddHandler _interactionObject.ActiveRingentitySlotHolesUpdated, AddressOf OnHoleChargingDataChanged
+        AddHandler _interactionObject.ActiveRingEntityHoleCollectionChanged, AddressOf OnHolesCollectionChanged
+        AddHandler _interactionObject.ActiveRingEntityChargeCollectionChanged, AddressOf OnHolesCollectionChanged
+        AddHandler _interactionObject.PropertyChangedInsideChargeInActiveRing, AddressOf OnRowChanged
+        AddHandler _interactionObject.ActiveScenariosBlastCollectionChanged, AddressOf OnBlastsUpdated
+        AddHandler _interactionObject.ActiveRingEntityPropertyChanged, AddressOf OnManualEditPropertyChanged
+        AddHandler _interactionObject.ActiveProject_DisplaySettingsPropertyChanged, AddressOf OnDisplaySettingsPropertyChanged
+        UpdateGridSettings(Me)
+    End Sub
+
     Public Event SortingOrderUpdated()
     Public Event SelectedRowsUpdated()
     Public Event RowsUpdated()
@@ -240,9 +262,9 @@ Public Class ChargeGridViewModel
 
         Dim rowList = New List(Of ChargeGridBindingRow)
         If entity IsNot Nothing AndAlso _interactionObject IsNot Nothing Then
-            If Me.Settings.DisplayMode = GridDisplayMode.Default Then
+            If Me.Settings.DisplayMode = ChargeGridSettings.ChargeGridDisplayMode.SelectedHole Then
                 ' Falls back to the hole of the active charge when this lookup yields no hole.
-                activeHole = _interactionObject(True)
+                activeHole = _interactionObject.ActiveHole(True)
                 If activeHole Is Nothing Then
                     If _interactionObject.ActiveCharge(True) IsNot Nothing Then
                         activeHole = _interactionObject.ActiveCharge(True).Hole
@@ -547,7 +569,7 @@ Public Class ChargeGridViewModel
     ''' is needed.
     ''' </summary>
     Private Sub OnActiveHoleChanged(sender As Object)
-        If Me.Settings.DisplayMode = GridDisplayMode.Default Then
+        If Me.Settings.DisplayMode = ChargeGridSettings.ChargeGridDisplayMode.SelectedHole Then
             PopulateRowCollection()
         End If
     End Sub

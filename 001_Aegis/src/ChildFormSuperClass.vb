@@ -35,6 +35,13 @@ Partial Public Class ChildFormSuperClass
         _global = globalSettings
     End Sub
 
+    ''' <summary>The settings' remembered choices (folders, filters) the child forms read and write.</summary>
+    Protected ReadOnly Property StringMap As Dictionary(Of String, String)
+        Get
+            Return _global.StringMap
+        End Get
+    End Property
+
     ''' <summary>The project the program has open.</summary>
     Protected ReadOnly Property ActiveProject As Project
         Get

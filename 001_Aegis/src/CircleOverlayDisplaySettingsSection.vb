@@ -9,6 +9,7 @@ Public Class CircleOverlayDisplaySettingsSection
     ''' <summary>The page of a circle overlay (toe or collar circles), under the caption given.</summary>
     Public Sub New(global_settings As GlobalSettings, settings As CircleOverlayDisplaySettings, caption As String)
         MyBase.New(global_settings, settings)
+        InitializeComponent()
         If Not String.IsNullOrEmpty(caption) Then node_circles.Text = caption
         LoadSettings()
     End Sub

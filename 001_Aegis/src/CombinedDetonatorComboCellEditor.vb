@@ -38,6 +38,10 @@ End Class
 Public Class DetonatorComboCellEditorDetonatorFacade
     Public ReadOnly Property Detonator As Detonator
 
+    Public Sub New(ByVal detonator As Detonator)
+        _Detonator = detonator
+    End Sub
+
     Public ReadOnly Property DatabaseID As String
         Get
             If Detonator Is Nothing Then Return String.Empty

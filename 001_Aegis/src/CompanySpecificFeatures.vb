@@ -2,12 +2,12 @@
 ''' Switches of the features built for particular companies. None is built into this program, so
 ''' each switch is off.
 ''' </summary>
-Public Module CompanySpecificFeatures
+Public NotInheritable Class CompanySpecificFeatures
 
     ''' <summary>The company's own IREDES workflow, which replaces the entity field slices of the section views.</summary>
-    Public ReadOnly Property IREDES As Boolean = False
+    Public Shared ReadOnly Property IREDES As Boolean = False
 
-End Module
+End Class
 
 ''' <summary>
 ''' The switch of the extended field display (scalar field slices drawn in the section views). It is

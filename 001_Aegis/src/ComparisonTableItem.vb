@@ -10,7 +10,7 @@ Imports UUBase
 Public Class ComparisonTableItem : Inherits CustomTableItem
 
     <Editor(GetType(ComparisonTableHeader.CollectionEditor), GetType(System.Drawing.Design.UITypeEditor))>
-    Public ReadOnly Property Columns As Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of TableHeader)
+    Public ReadOnly Property Columns As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of TableHeader)
         Get
             Return _headers
         End Get
@@ -21,7 +21,7 @@ Public Class ComparisonTableItem : Inherits CustomTableItem
     ''' _headers in place, so changes land directly in Columns.
     ''' </summary>
     Public Overrides Sub LaunchEditor()
-        Dim uiTypeEditor As System.Drawing.Design.UITypeEditor = TypeDescriptor.GetEditor(GetType(Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of ComparisonTableHeader)), GetType(System.Drawing.Design.UITypeEditor))
+        Dim uiTypeEditor As System.Drawing.Design.UITypeEditor = TypeDescriptor.GetEditor(GetType(UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of ComparisonTableHeader)), GetType(System.Drawing.Design.UITypeEditor))
         Dim service = New RuntimeServiceProvider()
         uiTypeEditor.EditValue(service, service, _headers)
     End Sub

@@ -18,6 +18,25 @@ Public Class CopyActiveRing2
   Private sourceRing As RingEntity
   Private _ignoreAfterScenarioNodeEvent As Boolean
 
+  ''' <summary>Copies the active ring set's selected ring.</summary>
+  Public Sub New(globalSettings As GlobalSettings, checkActiveRingSet As Boolean)
+    Me.New(globalSettings, globalSettings.ActiveProject.ActiveScenario.ActiveRingSet.SelectedRing, checkActiveRingSet)
+  End Sub
+
+  ''' <summary>
+  ''' Copies the ring to the rings ticked in the tree of the project's scenarios and ring sets (the rings of the
+  ''' active ring set ticked at first when checkActiveRingSet).
+  ''' </summary>
+  Public Sub New(globalSettings As GlobalSettings, ring As RingEntity, checkActiveRingSet As Boolean)
+    MyBase.New(globalSettings)
+    InitializeComponent()
+    sourceRing = ring
+    adjustCollarsOptionStringKey = NameOf(CopyActiveRing2) & ".AdjustCollars"
+    preserveHolesOptionStringKey = NameOf(CopyActiveRing2) & ".PreserveHoles"
+    AddHandler Me.FormClosing, AddressOf CopyActiveRing2_FormClosing
+    initializeDialog(globalSettings.ActiveProject, ring, checkActiveRingSet)
+  End Sub
+
   ''' <summary>
   ''' Restores the saved options. Stored text that does not parse as a Boolean leaves the checkbox
   ''' at its designer default.
@@ -152,7 +171,7 @@ Public Class CopyActiveRing2
             For Each holeOfactiveRing In activeRing.Ring.Holes
               Dim standardizedGeometry = convert(holeOfactiveRing, matrix)
               Dim newGeometry = convert(standardizedGeometry.Item1, standardizedGeometry.Item2, standardizedGeometry.Item3, inverseMatrix)
-              Dim newHole = HoleFactory.NewStraightHole(holeOfactiveRing.Id, newGeometry.Item1, newGeometry.Item2, holeOfactiveRing.Radius, holeOfactiveRing.Breakthrough, holeOfactiveRing.Comments, holeOfactiveRing.IsSurveyed)
+              Dim newHole = UUBase.Common.Core.HoleFactory.NewStraightHole(holeOfactiveRing.Id, newGeometry.Item1, newGeometry.Item2, holeOfactiveRing.Radius, holeOfactiveRing.Breakthrough, holeOfactiveRing.Comments, holeOfactiveRing.IsSurveyed)
               ' A transformed source pivot takes priority. Otherwise the nearest pivot in the
               ' destination's pivoting region is used and registered on the ring.
               If newGeometry.Item3 IsNot Nothing Then

@@ -2,6 +2,17 @@ Public Class CopyRingPlanes
 
     Private m_OkButtonPressed As Boolean
 
+    ''' <summary>
+    ''' The planes of the other ring sets' rings that the active ring set's reference line crosses, to be
+    ''' copied to it; in append mode those at the position of one of its rings are left out.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, isInAppendMode As Boolean)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        StopeRingTree.SetupStopeRingTree(globalSettings, isInAppendMode, globalSettings.ActiveProject.ActiveScenario.ActiveRingSet)
+        AddHandler Me.FormClosing, AddressOf Copy_Ring_Plane_FormClosing
+    End Sub
+
     Public ReadOnly Property GeneratedRings() As System.Collections.Generic.List(Of RingEntity)
         Get
             Return StopeRingTree.GeneratedRings

@@ -62,8 +62,8 @@ Partial Public Class CostModelManager
         selectedNode.Nodes.Add(newNode)
 
         '  Set common node properties
-        newNode.Image = My.Resources.CostModelResource.folder_closed_16x16
-        newNode.ImageExpanded = My.Resources.CostModelResource.folder_open_16x16
+        newNode.Image = My.Resources.folder_closed_16x16
+        newNode.ImageExpanded = My.Resources.folder_open_16x16
         ' The node path is its parent's path plus the new folder name.
         newNode.TagString = Path.Combine(currentPath, selectedPath)
         newNode.Style = ElementStyle1

@@ -103,15 +103,15 @@ Public Class CostModelSupergrid
 
                         Select Case prod_type
                             Case CostRule.ProductType.Primer
-                                e.Style.Image = My.Resources.UI_Images_Coarse.primer_small_16x16
+                                e.Style.Image = My.Resources.primer_small_16x16
                             Case CostRule.ProductType.Explosive
-                                e.Style.Image = My.Resources.UI_Images_Coarse.explosive_small_16x16
+                                e.Style.Image = My.Resources.explosive_small_16x16
                             Case CostRule.ProductType.Detonator
-                                e.Style.Image = My.Resources.UI_Images_Coarse.detonator_small_16x16
+                                e.Style.Image = My.Resources.detonator_small_16x16
                             ' Any other product type still gets a blank 16x16 image, so Group text
                             ' lines up across rows.
                             Case Else
-                                e.Style.Image = My.Resources.UI_Images_Coarse.blank_16x16
+                                e.Style.Image = My.Resources.blank_16x16
                         End Select
 
                     End If
@@ -184,7 +184,7 @@ Public Class CostModelSupergrid
                         ' When both checks fail, the empty-name message replaces the duplicate
                         ' message.
                         If errCol2 Then gr.InfoText = My.Resources.UI_Strings.str_The_cost_rule_must_not_have_an_empty
-                        gr.RowStyles.Default.RowHeaderStyle.InfoRowImage = If((errCol1 Or errCol2), My.Resources.UI_Images_Coarse.error_red_small_16x16, Nothing)
+                        gr.RowStyles.Default.RowHeaderStyle.InfoRowImage = If((errCol1 Or errCol2), My.Resources.error_red_small_16x16, Nothing)
 
                         For Each gc As GridCell In gr.Cells
                             If Not gc Is Nothing Then
@@ -302,14 +302,14 @@ Public Class CostModelSupergrid
         'set header style
         StromaGrid1.SuperGridControl1.PrimaryGrid.Header.Visible = False
         StromaGrid1.SuperGridControl1.DefaultVisualStyles.HeaderStyles.Default.Background = col_header_bkg2
-        StromaGrid1.SuperGridControl1.DefaultVisualStyles.HeaderStyles.Default.Image = My.Resources.UI_Images_Coarse.info_32x32
+        StromaGrid1.SuperGridControl1.DefaultVisualStyles.HeaderStyles.Default.Image = My.Resources.info_32x32
         StromaGrid1.SuperGridControl1.DefaultVisualStyles.HeaderStyles.Default.TextColor = System.Drawing.Color.Black
 
-        StromaGrid1.SuperGridControl1.PrimaryGrid.ColumnHeader.FilterImage = My.Resources.UI_Images_Coarse.filter_small_16x16
+        StromaGrid1.SuperGridControl1.PrimaryGrid.ColumnHeader.FilterImage = My.Resources.filter_small_16x16
         StromaGrid1.SuperGridControl1.PrimaryGrid.DefaultVisualStyles.FooterStyles.Default.Background = footer_bkg
 
         'set image for footer
-        StromaGrid1.SuperGridControl1.PrimaryGrid.DefaultVisualStyles.FooterStyles.Default.Image = My.Resources.UI_Images_Coarse.info_32x32
+        StromaGrid1.SuperGridControl1.PrimaryGrid.DefaultVisualStyles.FooterStyles.Default.Image = My.Resources.info_32x32
 
         StromaGrid1.SuperGridControl1.PrimaryGrid.DefaultVisualStyles.FooterStyles.Default.TextColor = System.Drawing.SystemColors.ActiveCaptionText
 

@@ -119,7 +119,7 @@ Public Class CreateOre
         System.Windows.Forms.Application.DoEvents()
         Dim m = Me.Viewport.marchingCubes(1, Point3.Origin, ResolutionX, ResolutionY, ResolutionZ, Delta, values, False)
         m.Color = System.Drawing.Color.Red
-        Me.oreMesh = New AegisMesh(m, Localizer.Ore, AegisMesh.MeshType.Unspecified) With {.Type = AegisMesh.MeshType.Contact}
+        Me.oreMesh = New AegisMesh(m, My.Resources.UI_Strings.Ore, AegisMesh.MeshType.Unspecified) With {.Type = AegisMesh.MeshType.Contact}
         Me.Viewport.CADMeshes.Add(Me.oreMesh)
     End Sub
 
@@ -191,7 +191,7 @@ Public Class CreateOre
             Dim vl As Point3 = vx + driftDirection
             vr = jitterPoint(vr, x, r)
             vl = jitterPoint(vl, x, r)
-            Dim path As AegisPath = New AegisPath({vr, vl}, Color.Black, driftName, Localizer.Drift)
+            Dim path As AegisPath = New AegisPath({vr, vl}, Color.Black, driftName, My.Resources.UI_Strings.str_Drift)
             Me.Viewport.CADPaths.Add(path)
             ' Tracked so DeleteDrifts can remove the path later.
             Me.driftList.Add(path)

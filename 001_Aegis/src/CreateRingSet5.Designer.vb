@@ -90,7 +90,7 @@ Partial Class CreateRingSet5
         '
         resources.ApplyResources(Me.CurrentRotationConventionButton, "CurrentRotationConventionButton")
         Me.CurrentRotationConventionButton.BeginGroup = True
-        Me.CurrentRotationConventionButton.Image = Global.Aegis.My.Resources.Icons.current_rotation_convention
+        Me.CurrentRotationConventionButton.Image = Global.Aegis.My.Resources.current_rotation_convention
         Me.CurrentRotationConventionButton.Name = "CurrentRotationConventionButton"
         Me.CurrentRotationConventionButton.SubItemsExpandWidth = 14
         Me.SuperTooltip1.SetSuperTooltip(Me.CurrentRotationConventionButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("CurrentRotationConventionButton.SuperTooltip"), resources.GetString("CurrentRotationConventionButton.SuperTooltip1"), resources.GetString("CurrentRotationConventionButton.SuperTooltip2"), CType(resources.GetObject("CurrentRotationConventionButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("CurrentRotationConventionButton.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("CurrentRotationConventionButton.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
@@ -99,7 +99,7 @@ Partial Class CreateRingSet5
         '
         resources.ApplyResources(Me.CurrentDumpConventionButton, "CurrentDumpConventionButton")
         Me.CurrentDumpConventionButton.BeginGroup = True
-        Me.CurrentDumpConventionButton.Image = Global.Aegis.My.Resources.Icons.current_dump_convention
+        Me.CurrentDumpConventionButton.Image = Global.Aegis.My.Resources.current_dump_convention
         Me.CurrentDumpConventionButton.Name = "CurrentDumpConventionButton"
         Me.CurrentDumpConventionButton.SubItemsExpandWidth = 14
         Me.SuperTooltip1.SetSuperTooltip(Me.CurrentDumpConventionButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("CurrentDumpConventionButton.SuperTooltip"), resources.GetString("CurrentDumpConventionButton.SuperTooltip1"), resources.GetString("CurrentDumpConventionButton.SuperTooltip2"), CType(resources.GetObject("CurrentDumpConventionButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("CurrentDumpConventionButton.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("CurrentDumpConventionButton.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
@@ -109,7 +109,7 @@ Partial Class CreateRingSet5
         resources.ApplyResources(Me.ViewButton, "ViewButton")
         Me.ViewButton.AutoExpandOnClick = True
         Me.ViewButton.BeginGroup = True
-        Me.ViewButton.Image = Global.Aegis.My.Resources.Icons.views_32x32
+        Me.ViewButton.Image = Global.Aegis.My.Resources.views_32x32
         Me.ViewButton.Name = "ViewButton"
         Me.ViewButton.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.DefaultView1Button, Me.DefaultView2Button, Me.DefaultView3Button, Me.DefaultView4Button, Me.DefaultView5Button})
         Me.ViewButton.SubItemsExpandWidth = 14
@@ -118,35 +118,35 @@ Partial Class CreateRingSet5
         'DefaultView1Button
         '
         resources.ApplyResources(Me.DefaultView1Button, "DefaultView1Button")
-        Me.DefaultView1Button.Image = Global.Aegis.My.Resources.Icons.view_1_16x16
+        Me.DefaultView1Button.Image = Global.Aegis.My.Resources.view_1_16x16
         Me.DefaultView1Button.Name = "DefaultView1Button"
         Me.SuperTooltip1.SetSuperTooltip(Me.DefaultView1Button, CType(resources.GetObject("DefaultView1Button.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
         '
         'DefaultView2Button
         '
         resources.ApplyResources(Me.DefaultView2Button, "DefaultView2Button")
-        Me.DefaultView2Button.Image = Global.Aegis.My.Resources.Icons.view_2_16x16
+        Me.DefaultView2Button.Image = Global.Aegis.My.Resources.view_2_16x16
         Me.DefaultView2Button.Name = "DefaultView2Button"
         Me.SuperTooltip1.SetSuperTooltip(Me.DefaultView2Button, CType(resources.GetObject("DefaultView2Button.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
         '
         'DefaultView3Button
         '
         resources.ApplyResources(Me.DefaultView3Button, "DefaultView3Button")
-        Me.DefaultView3Button.Image = Global.Aegis.My.Resources.Icons.view_3_16x16
+        Me.DefaultView3Button.Image = Global.Aegis.My.Resources.view_3_16x16
         Me.DefaultView3Button.Name = "DefaultView3Button"
         Me.SuperTooltip1.SetSuperTooltip(Me.DefaultView3Button, CType(resources.GetObject("DefaultView3Button.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
         '
         'DefaultView4Button
         '
         resources.ApplyResources(Me.DefaultView4Button, "DefaultView4Button")
-        Me.DefaultView4Button.Image = Global.Aegis.My.Resources.Icons.view_4_16x16
+        Me.DefaultView4Button.Image = Global.Aegis.My.Resources.view_4_16x16
         Me.DefaultView4Button.Name = "DefaultView4Button"
         Me.SuperTooltip1.SetSuperTooltip(Me.DefaultView4Button, CType(resources.GetObject("DefaultView4Button.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
         '
         'DefaultView5Button
         '
         resources.ApplyResources(Me.DefaultView5Button, "DefaultView5Button")
-        Me.DefaultView5Button.Image = Global.Aegis.My.Resources.Icons.view_5_16x16
+        Me.DefaultView5Button.Image = Global.Aegis.My.Resources.view_5_16x16
         Me.DefaultView5Button.Name = "DefaultView5Button"
         Me.SuperTooltip1.SetSuperTooltip(Me.DefaultView5Button, CType(resources.GetObject("DefaultView5Button.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
         '
@@ -154,7 +154,7 @@ Partial Class CreateRingSet5
         '
         resources.ApplyResources(Me.LaunchBuildLinesButton, "LaunchBuildLinesButton")
         Me.LaunchBuildLinesButton.BeginGroup = True
-        Me.LaunchBuildLinesButton.Image = Global.Aegis.My.Resources.Icons.polyline_ring_planes_32x32
+        Me.LaunchBuildLinesButton.Image = Global.Aegis.My.Resources.polyline_ring_planes_32x32
         Me.LaunchBuildLinesButton.Name = "LaunchBuildLinesButton"
         Me.LaunchBuildLinesButton.SubItemsExpandWidth = 14
         Me.SuperTooltip1.SetSuperTooltip(Me.LaunchBuildLinesButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("LaunchBuildLinesButton.SuperTooltip"), resources.GetString("LaunchBuildLinesButton.SuperTooltip1"), resources.GetString("LaunchBuildLinesButton.SuperTooltip2"), CType(resources.GetObject("LaunchBuildLinesButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("LaunchBuildLinesButton.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("LaunchBuildLinesButton.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
@@ -172,7 +172,7 @@ Partial Class CreateRingSet5
         '
         resources.ApplyResources(Me.BurdenTypeButton, "BurdenTypeButton")
         Me.BurdenTypeButton.BeginGroup = True
-        Me.BurdenTypeButton.Image = Global.Aegis.My.Resources.Icons.burden_distance_32x32
+        Me.BurdenTypeButton.Image = Global.Aegis.My.Resources.burden_distance_32x32
         Me.BurdenTypeButton.Name = "BurdenTypeButton"
         Me.BurdenTypeButton.SubItemsExpandWidth = 14
         Me.SuperTooltip1.SetSuperTooltip(Me.BurdenTypeButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("BurdenTypeButton.SuperTooltip"), resources.GetString("BurdenTypeButton.SuperTooltip1"), resources.GetString("BurdenTypeButton.SuperTooltip2"), CType(resources.GetObject("BurdenTypeButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("BurdenTypeButton.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("BurdenTypeButton.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
@@ -181,7 +181,7 @@ Partial Class CreateRingSet5
         '
         resources.ApplyResources(Me.RestoreParametersButton, "RestoreParametersButton")
         Me.RestoreParametersButton.AutoExpandOnClick = True
-        Me.RestoreParametersButton.Image = Global.Aegis.My.Resources.Icons.ringset_settings_32x32
+        Me.RestoreParametersButton.Image = Global.Aegis.My.Resources.ringset_settings_32x32
         Me.RestoreParametersButton.Name = "RestoreParametersButton"
         Me.SuperTooltip1.SetSuperTooltip(Me.RestoreParametersButton, CType(resources.GetObject("RestoreParametersButton.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
         '

@@ -16,6 +16,13 @@ Public MustInherit Class CustomTableItem
     MyBase.New()
   End Sub
 
+  ''' <summary>A table whose headers are its columns (True) or its rows (False).</summary>
+  Protected Sub New(ByVal columns As Boolean)
+    Me.New()
+    _columns = columns
+    createHeaders()
+  End Sub
+
 #Region "properties"
   Public Const HEADERS_PROPERTY_IDENTIFIER As String = "Headers"
   Protected _headers As ObservableCollectionWithElementPropertyChanged(Of TableHeader)

@@ -4,6 +4,16 @@ Imports UUBase.Common.Core
 Imports Aegis.Common
 Public Class DeleteMultipleCharges
 
+    ''' <summary>The charges of the active ring set's selected ring; the active charge is selected at first.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        ChargeSelectionControl.GlobalSettings = globalSettings
+        ChargeSelectionControl.Ring = ActiveProject.ActiveScenario.ActiveRingSet.SelectedRing
+        ChargeSelectionControl.SelectedCharge = _global.InteractionObject.ActiveCharge(False)
+        AddHandler Me.FormClosing, AddressOf Form_Closing
+    End Sub
+
     ''' <summary>
     ''' Each charge is removed from its own hole's charge list, so checked charges spread over
     ''' several holes go in one pass.

@@ -6,6 +6,14 @@ Imports UUBase.Common.Core
 ''' the dialog closes with OK.
 ''' </summary>
 Public Class DeleteMultipleHoles
+
+	''' <summary>The holes of the active ring set's selected ring; the active hole is selected at first.</summary>
+	Public Sub New(globalSettings As GlobalSettings)
+		MyBase.New(globalSettings)
+		InitializeComponent()
+		HoleSelectionControl.Ring = ActiveProject.ActiveScenario.ActiveRingSet.SelectedRing
+		HoleSelectionControl.SelectedHole = _global.InteractionObject.ActiveHole(False)
+	End Sub
 	Private Sub DeleteHole()
 
 		For Each hole In HoleSelectionControl.CheckedHoles

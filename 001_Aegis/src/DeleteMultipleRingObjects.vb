@@ -14,11 +14,16 @@ Public Class DeleteMultipleRingObjects
     End Enum
 
     Private target As TargetObject
+
+    ''' <summary>Deletes the checked holes, charges or priming points (or all three kinds) of the scenario's rings.</summary>
+    Public Sub New(target As TargetObject, scenario As Scenario)
+        MyBase.New(scenario)
+        Me.target = target
+    End Sub
     Protected Overrides Function BulkOpHoles(re As RingEntity, holes() As UUBase.Common.Core.Hole) As Integer
         Dim deletedCount As Integer = 0
         Dim n As Integer
-        ' The field is never given a value here, so it stays at its default of 0 (NotSpecific)
-        ' and all three kinds are removed.
+        ' NotSpecific (0) removes all three kinds.
         Select Case target
             Case TargetObject.NotSpecific, TargetObject.Hole
                 n = holes.Count - 1

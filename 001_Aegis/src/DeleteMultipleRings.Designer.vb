@@ -114,50 +114,50 @@ Partial Class DeleteMultipleRings
         resources.ApplyResources(Me.selectAllButton, "selectAllButton")
         Me.selectAllButton.BeginGroup = True
         Me.selectAllButton.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.selectAllButton.Image = My.Resources.Images.AEGIS_List_Select_All_32x32
+        Me.selectAllButton.Image = My.Resources.AEGIS_List_Select_All_32x32
         Me.selectAllButton.Name = "selectAllButton"
         Me.selectAllButton.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.selectAllButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectAllButton.SuperTooltip"), resources.GetString("selectAllButton.SuperTooltip1"), resources.GetString("selectAllButton.SuperTooltip2"), My.Resources.Images.AEGIS_List_Select_All_32x32, CType(resources.GetObject("selectAllButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectAllButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.selectAllButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectAllButton.SuperTooltip"), resources.GetString("selectAllButton.SuperTooltip1"), resources.GetString("selectAllButton.SuperTooltip2"), My.Resources.AEGIS_List_Select_All_32x32, CType(resources.GetObject("selectAllButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectAllButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'selectNoneButton
         '
         resources.ApplyResources(Me.selectNoneButton, "selectNoneButton")
-        Me.selectNoneButton.Image = My.Resources.Images.AEGIS_List_Select_None_32x32
+        Me.selectNoneButton.Image = My.Resources.AEGIS_List_Select_None_32x32
         Me.selectNoneButton.Name = "selectNoneButton"
         Me.selectNoneButton.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.selectNoneButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectNoneButton.SuperTooltip"), resources.GetString("selectNoneButton.SuperTooltip1"), resources.GetString("selectNoneButton.SuperTooltip2"), My.Resources.Images.AEGIS_List_Select_None_32x32, CType(resources.GetObject("selectNoneButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectNoneButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.selectNoneButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectNoneButton.SuperTooltip"), resources.GetString("selectNoneButton.SuperTooltip1"), resources.GetString("selectNoneButton.SuperTooltip2"), My.Resources.AEGIS_List_Select_None_32x32, CType(resources.GetObject("selectNoneButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectNoneButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'selectBeforeButton
         '
         resources.ApplyResources(Me.selectBeforeButton, "selectBeforeButton")
-        Me.selectBeforeButton.Image = My.Resources.Images.AEGIS_List_Select_Above_32x32
+        Me.selectBeforeButton.Image = My.Resources.AEGIS_List_Select_Above_32x32
         Me.selectBeforeButton.Name = "selectBeforeButton"
         Me.selectBeforeButton.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.selectBeforeButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectBeforeButton.SuperTooltip"), resources.GetString("selectBeforeButton.SuperTooltip1"), resources.GetString("selectBeforeButton.SuperTooltip2"), My.Resources.Images.AEGIS_List_Select_Above_32x32, CType(resources.GetObject("selectBeforeButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectBeforeButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.selectBeforeButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectBeforeButton.SuperTooltip"), resources.GetString("selectBeforeButton.SuperTooltip1"), resources.GetString("selectBeforeButton.SuperTooltip2"), My.Resources.AEGIS_List_Select_Above_32x32, CType(resources.GetObject("selectBeforeButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectBeforeButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'selectAfterButton
         '
         resources.ApplyResources(Me.selectAfterButton, "selectAfterButton")
-        Me.selectAfterButton.Image = My.Resources.Images.AEGIS_List_Select_Below_32x32
+        Me.selectAfterButton.Image = My.Resources.AEGIS_List_Select_Below_32x32
         Me.selectAfterButton.Name = "selectAfterButton"
         Me.selectAfterButton.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.selectAfterButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectAfterButton.SuperTooltip"), resources.GetString("selectAfterButton.SuperTooltip1"), resources.GetString("selectAfterButton.SuperTooltip2"), My.Resources.Images.AEGIS_List_Select_Below_32x32, CType(resources.GetObject("selectAfterButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectAfterButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.selectAfterButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectAfterButton.SuperTooltip"), resources.GetString("selectAfterButton.SuperTooltip1"), resources.GetString("selectAfterButton.SuperTooltip2"), My.Resources.AEGIS_List_Select_Below_32x32, CType(resources.GetObject("selectAfterButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectAfterButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'selectEvenButton
         '
         resources.ApplyResources(Me.selectEvenButton, "selectEvenButton")
-        Me.selectEvenButton.Image = My.Resources.Images.AEGIS_List_EvenChecked_32x32
+        Me.selectEvenButton.Image = My.Resources.AEGIS_List_EvenChecked_32x32
         Me.selectEvenButton.Name = "selectEvenButton"
         Me.selectEvenButton.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.selectEvenButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectEvenButton.SuperTooltip"), resources.GetString("selectEvenButton.SuperTooltip1"), resources.GetString("selectEvenButton.SuperTooltip2"), My.Resources.Images.AEGIS_List_EvenChecked_32x32, CType(resources.GetObject("selectEvenButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectEvenButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.selectEvenButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("selectEvenButton.SuperTooltip"), resources.GetString("selectEvenButton.SuperTooltip1"), resources.GetString("selectEvenButton.SuperTooltip2"), My.Resources.AEGIS_List_EvenChecked_32x32, CType(resources.GetObject("selectEvenButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("selectEvenButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'invertSelectionButton
         '
         resources.ApplyResources(Me.invertSelectionButton, "invertSelectionButton")
-        Me.invertSelectionButton.Image = My.Resources.Images.AEGIS_List_Invert_Selection_32x32
+        Me.invertSelectionButton.Image = My.Resources.AEGIS_List_Invert_Selection_32x32
         Me.invertSelectionButton.Name = "invertSelectionButton"
         Me.invertSelectionButton.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.invertSelectionButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("invertSelectionButton.SuperTooltip"), resources.GetString("invertSelectionButton.SuperTooltip1"), resources.GetString("invertSelectionButton.SuperTooltip2"), My.Resources.Images.AEGIS_List_Invert_Selection_32x32, CType(resources.GetObject("invertSelectionButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("invertSelectionButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.invertSelectionButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("invertSelectionButton.SuperTooltip"), resources.GetString("invertSelectionButton.SuperTooltip1"), resources.GetString("invertSelectionButton.SuperTooltip2"), My.Resources.AEGIS_List_Invert_Selection_32x32, CType(resources.GetObject("invertSelectionButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("invertSelectionButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'RibbonBar2
         '
@@ -185,11 +185,11 @@ Partial Class DeleteMultipleRings
         '
         resources.ApplyResources(Me.PrintButton, "PrintButton")
         Me.PrintButton.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.PrintButton.Image = My.Resources.Images.print_32x32
+        Me.PrintButton.Image = My.Resources.print_32x32
         Me.PrintButton.Name = "PrintButton"
         Me.PrintButton.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.PrintMenuItem, Me.CopyToClipboardMenuItem})
         Me.PrintButton.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.PrintButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("PrintButton.SuperTooltip"), resources.GetString("PrintButton.SuperTooltip1"), resources.GetString("PrintButton.SuperTooltip2"), My.Resources.Images.print_32x32, CType(resources.GetObject("PrintButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("PrintButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.PrintButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("PrintButton.SuperTooltip"), resources.GetString("PrintButton.SuperTooltip1"), resources.GetString("PrintButton.SuperTooltip2"), My.Resources.print_32x32, CType(resources.GetObject("PrintButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("PrintButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'PrintMenuItem
         '

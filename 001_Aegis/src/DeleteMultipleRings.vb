@@ -17,6 +17,33 @@ Partial Public Class DeleteMultipleRings
 
     Private _hasSelectedAll As Boolean
 
+    ''' <summary>
+    ''' The rings of the active ring set, edited, surveyed and blast rings marked; all of them checked at first
+    ''' when selectAll, else the active ring.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, selectAll As Boolean)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _hasSelectedAll = selectAll
+
+        Dim ringSet As RingSet = ActiveProject.ActiveScenario.ActiveRingSet
+        ringSelectionControl.RingSet = ringSet
+        ringSelectionControl.SelectedRing = ringSet.SelectedRing
+        ringSelectionControl.MarkRingsAsEdited(Function(r As RingEntity) r.EditState <> 0 And Not (r.EditState = RingEntity.EditStates.SlotPlacement))
+        ringSelectionControl.MarkRingsAsSurveyed()
+        ringSelectionControl.MarkBlastRings()
+        AddHandler ringSelectionControl.Rings.CollectionChanged, AddressOf rings_CollectionChanged
+        AddHandler ringsGroupBox.Enter, AddressOf ringsGroupBox_Enter
+        AddHandler Me.FormClosing, AddressOf DeleteMultipleRings_FormClosing
+        AddHandler Me.HelpButtonClicked, AddressOf DeleteMultipleRingsForm_HelpRequested
+        If selectAll Then
+            ringSelectionControl.SelectAll()
+        Else
+            ringSelectionControl.SelectActiveRing()
+        End If
+        OkButton.Enabled = ringSelectionControl.Rings.Count > 0
+    End Sub
+
 #Region "Event handlers"
 
     ''' <summary>

@@ -35,7 +35,7 @@ Public Class DimensionConditionalVibility
             ' dropped and raises no event.
             If value.EffectivelyEquals(_DisplayLineMinimumLength, 0.00001) Then Return
             _DisplayLineMinimumLength = value
-            OnPropertyChanged(NameOf(_DisplayLineMinimumLength))
+            OnPropertyChanged(NameOf(DisplayLineMinimumLength))
         End Set
     End Property
     Private _DisplayLineMinimumLength As Double
@@ -69,7 +69,7 @@ Public Class DimensionConditionalVibility
             End Select
             If value.EffectivelyEquals(_DisplayTextMinimumLength, 0.00001) Then Return
             _DisplayTextMinimumLength = value
-            OnPropertyChanged(NameOf(_DisplayTextMinimumLength))
+            OnPropertyChanged(NameOf(DisplayTextMinimumLength))
         End Set
     End Property
     Private _DisplayTextMinimumLength As Double

@@ -77,8 +77,8 @@ Public Class DrawHolePolylinesInRing
 
         ' An infinite or NaN box is reported as no box, so the view is never fitted to it.
         If res Is Nothing OrElse
-            AxisAlignedBoundingBoxF.isInfinity(res) OrElse
-            AxisAlignedBoundingBoxF.isNaN(res) Then
+            res.isInfinity() OrElse
+            res.isNaN() Then
 
             Return Nothing
         End If

@@ -144,18 +144,18 @@ Partial Public Class ExpansionExpressionBuilder
         '
         'ImportButton
         '
-        Me.ImportButton.Image = My.Resources.ImageResources.import_from_csv_32x32
+        Me.ImportButton.Image = My.Resources.import_from_csv_32x32
         Me.ImportButton.Name = "ImportButton"
         Me.ImportButton.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.ImportButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ImportButton.SuperTooltip"), resources.GetString("ImportButton.SuperTooltip1"), resources.GetString("ImportButton.SuperTooltip2"), My.Resources.ImageResources.import_from_csv_32x32, CType(resources.GetObject("ImportButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ImportButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ImportButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ImportButton.SuperTooltip"), resources.GetString("ImportButton.SuperTooltip1"), resources.GetString("ImportButton.SuperTooltip2"), My.Resources.import_from_csv_32x32, CType(resources.GetObject("ImportButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ImportButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         resources.ApplyResources(Me.ImportButton, "ImportButton")
         '
         'ExportButton
         '
-        Me.ExportButton.Image = My.Resources.ImageResources.export_to_csv_32x32
+        Me.ExportButton.Image = My.Resources.export_to_csv_32x32
         Me.ExportButton.Name = "ExportButton"
         Me.ExportButton.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.ExportButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ExportButton.SuperTooltip"), resources.GetString("ExportButton.SuperTooltip1"), resources.GetString("ExportButton.SuperTooltip2"), My.Resources.ImageResources.export_to_csv_32x32, CType(resources.GetObject("ExportButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ExportButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ExportButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ExportButton.SuperTooltip"), resources.GetString("ExportButton.SuperTooltip1"), resources.GetString("ExportButton.SuperTooltip2"), My.Resources.export_to_csv_32x32, CType(resources.GetObject("ExportButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ExportButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         resources.ApplyResources(Me.ExportButton, "ExportButton")
         '
         'SelectFileRibbonBar
@@ -189,23 +189,23 @@ Partial Public Class ExpansionExpressionBuilder
         Me.FileComboBox.DropDownHeight = 106
         Me.FileComboBox.DropDownWidth = 315
         Me.FileComboBox.Name = "FileComboBox"
-        Me.SuperTooltip1.SetSuperTooltip(Me.FileComboBox, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("FileComboBox.SuperTooltip"), resources.GetString("FileComboBox.SuperTooltip1"), resources.GetString("FileComboBox.SuperTooltip2"), My.Resources.ImageResources.folder_open_32x32, CType(resources.GetObject("FileComboBox.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("FileComboBox.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.FileComboBox, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("FileComboBox.SuperTooltip"), resources.GetString("FileComboBox.SuperTooltip1"), resources.GetString("FileComboBox.SuperTooltip2"), My.Resources.folder_open_32x32, CType(resources.GetObject("FileComboBox.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("FileComboBox.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'NewButton
         '
-        Me.NewButton.Image = My.Resources.ImageResources.document_new_32x32
+        Me.NewButton.Image = My.Resources.document_new_32x32
         Me.NewButton.Name = "NewButton"
         Me.NewButton.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.NewButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("NewButton.SuperTooltip"), resources.GetString("NewButton.SuperTooltip1"), resources.GetString("NewButton.SuperTooltip2"), My.Resources.ImageResources.document_new_32x32, CType(resources.GetObject("NewButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("NewButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.NewButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("NewButton.SuperTooltip"), resources.GetString("NewButton.SuperTooltip1"), resources.GetString("NewButton.SuperTooltip2"), My.Resources.document_new_32x32, CType(resources.GetObject("NewButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("NewButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         resources.ApplyResources(Me.NewButton, "NewButton")
         '
         'SaveButton
         '
         Me.SaveButton.Enabled = False
-        Me.SaveButton.Image = My.Resources.ImageResources.save_32x32
+        Me.SaveButton.Image = My.Resources.save_32x32
         Me.SaveButton.Name = "SaveButton"
         Me.SaveButton.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.SaveButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("SaveButton.SuperTooltip"), resources.GetString("SaveButton.SuperTooltip1"), resources.GetString("SaveButton.SuperTooltip2"), My.Resources.ImageResources.save_32x32, CType(resources.GetObject("SaveButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("SaveButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.SaveButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("SaveButton.SuperTooltip"), resources.GetString("SaveButton.SuperTooltip1"), resources.GetString("SaveButton.SuperTooltip2"), My.Resources.save_32x32, CType(resources.GetObject("SaveButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("SaveButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         resources.ApplyResources(Me.SaveButton, "SaveButton")
         '
         'LabelX1
@@ -218,10 +218,10 @@ Partial Public Class ExpansionExpressionBuilder
         'PictureBox1
         '
         Me.PictureBox1.BackColor = System.Drawing.Color.Transparent
-        Me.PictureBox1.Image = My.Resources.ImageResources.formula_20x105
+        Me.PictureBox1.Image = My.Resources.formula_20x105
         resources.ApplyResources(Me.PictureBox1, "PictureBox1")
         Me.PictureBox1.Name = "PictureBox1"
-        Me.SuperTooltip1.SetSuperTooltip(Me.PictureBox1, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("PictureBox1.SuperTooltip"), resources.GetString("PictureBox1.SuperTooltip1"), resources.GetString("PictureBox1.SuperTooltip2"), My.Resources.ImageResources.function_32x32, CType(resources.GetObject("PictureBox1.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("PictureBox1.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.PictureBox1, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("PictureBox1.SuperTooltip"), resources.GetString("PictureBox1.SuperTooltip1"), resources.GetString("PictureBox1.SuperTooltip2"), My.Resources.function_32x32, CType(resources.GetObject("PictureBox1.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("PictureBox1.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         Me.PictureBox1.TabStop = False
         '
         'GroupPanel1
@@ -262,45 +262,45 @@ Partial Public Class ExpansionExpressionBuilder
         '
         Me.ButtonClearSelection.FlatAppearance.BorderSize = 0
         resources.ApplyResources(Me.ButtonClearSelection, "ButtonClearSelection")
-        Me.ButtonClearSelection.Image = My.Resources.ImageResources.cells_erase_16x16
+        Me.ButtonClearSelection.Image = My.Resources.cells_erase_16x16
         Me.ButtonClearSelection.Name = "ButtonClearSelection"
-        Me.SuperTooltip1.SetSuperTooltip(Me.ButtonClearSelection, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonClearSelection.SuperTooltip"), resources.GetString("ButtonClearSelection.SuperTooltip1"), resources.GetString("ButtonClearSelection.SuperTooltip2"), My.Resources.ImageResources.cells_erase_32x32, CType(resources.GetObject("ButtonClearSelection.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonClearSelection.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ButtonClearSelection, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonClearSelection.SuperTooltip"), resources.GetString("ButtonClearSelection.SuperTooltip1"), resources.GetString("ButtonClearSelection.SuperTooltip2"), My.Resources.cells_erase_32x32, CType(resources.GetObject("ButtonClearSelection.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonClearSelection.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         Me.ButtonClearSelection.UseVisualStyleBackColor = True
         '
         'ButtonPasteInput
         '
         Me.ButtonPasteInput.FlatAppearance.BorderSize = 0
         resources.ApplyResources(Me.ButtonPasteInput, "ButtonPasteInput")
-        Me.ButtonPasteInput.Image = My.Resources.ImageResources.clipboard_paste_16x16
+        Me.ButtonPasteInput.Image = My.Resources.clipboard_paste_16x16
         Me.ButtonPasteInput.Name = "ButtonPasteInput"
-        Me.SuperTooltip1.SetSuperTooltip(Me.ButtonPasteInput, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonPasteInput.SuperTooltip"), resources.GetString("ButtonPasteInput.SuperTooltip1"), resources.GetString("ButtonPasteInput.SuperTooltip2"), My.Resources.ImageResources.clipboard_paste_32x23, CType(resources.GetObject("ButtonPasteInput.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonPasteInput.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ButtonPasteInput, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonPasteInput.SuperTooltip"), resources.GetString("ButtonPasteInput.SuperTooltip1"), resources.GetString("ButtonPasteInput.SuperTooltip2"), My.Resources.clipboard_paste_32x23, CType(resources.GetObject("ButtonPasteInput.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonPasteInput.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         Me.ButtonPasteInput.UseVisualStyleBackColor = True
         '
         'ButtonRemoveRow
         '
         Me.ButtonRemoveRow.FlatAppearance.BorderSize = 0
         resources.ApplyResources(Me.ButtonRemoveRow, "ButtonRemoveRow")
-        Me.ButtonRemoveRow.Image = My.Resources.ImageResources.cells_row_delete_16x16
+        Me.ButtonRemoveRow.Image = My.Resources.cells_row_delete_16x16
         Me.ButtonRemoveRow.Name = "ButtonRemoveRow"
-        Me.SuperTooltip1.SetSuperTooltip(Me.ButtonRemoveRow, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonRemoveRow.SuperTooltip"), resources.GetString("ButtonRemoveRow.SuperTooltip1"), resources.GetString("ButtonRemoveRow.SuperTooltip2"), My.Resources.ImageResources.cells_row_delete_32x32, CType(resources.GetObject("ButtonRemoveRow.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonRemoveRow.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ButtonRemoveRow, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonRemoveRow.SuperTooltip"), resources.GetString("ButtonRemoveRow.SuperTooltip1"), resources.GetString("ButtonRemoveRow.SuperTooltip2"), My.Resources.cells_row_delete_32x32, CType(resources.GetObject("ButtonRemoveRow.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonRemoveRow.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         Me.ButtonRemoveRow.UseVisualStyleBackColor = True
         '
         'ButtonCutInput
         '
         Me.ButtonCutInput.FlatAppearance.BorderSize = 0
         resources.ApplyResources(Me.ButtonCutInput, "ButtonCutInput")
-        Me.ButtonCutInput.Image = My.Resources.ImageResources.clipboard_cut
+        Me.ButtonCutInput.Image = My.Resources.clipboard_cut
         Me.ButtonCutInput.Name = "ButtonCutInput"
-        Me.SuperTooltip1.SetSuperTooltip(Me.ButtonCutInput, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonCutInput.SuperTooltip"), resources.GetString("ButtonCutInput.SuperTooltip1"), resources.GetString("ButtonCutInput.SuperTooltip2"), My.Resources.ImageResources.clipboard_cut_32x32, CType(resources.GetObject("ButtonCutInput.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonCutInput.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ButtonCutInput, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonCutInput.SuperTooltip"), resources.GetString("ButtonCutInput.SuperTooltip1"), resources.GetString("ButtonCutInput.SuperTooltip2"), My.Resources.clipboard_cut_32x32, CType(resources.GetObject("ButtonCutInput.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonCutInput.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         Me.ButtonCutInput.UseVisualStyleBackColor = True
         '
         'ButtonCopyInput
         '
         Me.ButtonCopyInput.FlatAppearance.BorderSize = 0
         resources.ApplyResources(Me.ButtonCopyInput, "ButtonCopyInput")
-        Me.ButtonCopyInput.Image = My.Resources.ImageResources.clipboard_copy
+        Me.ButtonCopyInput.Image = My.Resources.clipboard_copy
         Me.ButtonCopyInput.Name = "ButtonCopyInput"
-        Me.SuperTooltip1.SetSuperTooltip(Me.ButtonCopyInput, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonCopyInput.SuperTooltip"), resources.GetString("ButtonCopyInput.SuperTooltip1"), resources.GetString("ButtonCopyInput.SuperTooltip2"), My.Resources.ImageResources.clipboard_copy_32x32, CType(resources.GetObject("ButtonCopyInput.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonCopyInput.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ButtonCopyInput, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonCopyInput.SuperTooltip"), resources.GetString("ButtonCopyInput.SuperTooltip1"), resources.GetString("ButtonCopyInput.SuperTooltip2"), My.Resources.clipboard_copy_32x32, CType(resources.GetObject("ButtonCopyInput.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ButtonCopyInput.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         Me.ButtonCopyInput.UseVisualStyleBackColor = True
         '
         'InputGrid
@@ -312,7 +312,7 @@ Partial Public Class ExpansionExpressionBuilder
         Me.InputGrid.Name = "InputGrid"
         Me.InputGrid.PreventNonNumericPaste = False
         Me.InputGrid.RetainEmptyEntries = False
-        Me.SuperTooltip1.SetSuperTooltip(Me.InputGrid, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("InputGrid.SuperTooltip"), resources.GetString("InputGrid.SuperTooltip1"), resources.GetString("InputGrid.SuperTooltip2"), My.Resources.ImageResources.cells_row_add_32x32, CType(resources.GetObject("InputGrid.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("InputGrid.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.InputGrid, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("InputGrid.SuperTooltip"), resources.GetString("InputGrid.SuperTooltip1"), resources.GetString("InputGrid.SuperTooltip2"), My.Resources.cells_row_add_32x32, CType(resources.GetObject("InputGrid.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("InputGrid.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'PreviewGrid
         '
@@ -380,7 +380,7 @@ Partial Public Class ExpansionExpressionBuilder
         Me.ExpressionTextbox.Name = "ExpressionTextbox"
         Me.ExpressionTextbox.PasteEventHandler = Nothing
         Me.ExpressionTextbox.ReadOnly = True
-        Me.SuperTooltip1.SetSuperTooltip(Me.ExpressionTextbox, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ExpressionTextbox.SuperTooltip"), resources.GetString("ExpressionTextbox.SuperTooltip1"), resources.GetString("ExpressionTextbox.SuperTooltip2"), My.Resources.ImageResources.function_32x32, CType(resources.GetObject("ExpressionTextbox.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ExpressionTextbox.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ExpressionTextbox, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ExpressionTextbox.SuperTooltip"), resources.GetString("ExpressionTextbox.SuperTooltip1"), resources.GetString("ExpressionTextbox.SuperTooltip2"), My.Resources.function_32x32, CType(resources.GetObject("ExpressionTextbox.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("ExpressionTextbox.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         Me.ExpressionTextbox.ValidatingEventHandler = Nothing
         '
         'LabelX3
@@ -561,10 +561,10 @@ Partial Public Class ExpansionExpressionBuilder
         Me.CopyButton.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
         resources.ApplyResources(Me.CopyButton, "CopyButton")
         Me.CopyButton.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
-        Me.CopyButton.Image = My.Resources.ImageResources.clipboard_copy
+        Me.CopyButton.Image = My.Resources.clipboard_copy
         Me.CopyButton.Name = "CopyButton"
         Me.CopyButton.Style = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
-        Me.SuperTooltip1.SetSuperTooltip(Me.CopyButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("CopyButton.SuperTooltip"), resources.GetString("CopyButton.SuperTooltip1"), resources.GetString("CopyButton.SuperTooltip2"), My.Resources.ImageResources.clipboard_copy_32x32, CType(resources.GetObject("CopyButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("CopyButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.CopyButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("CopyButton.SuperTooltip"), resources.GetString("CopyButton.SuperTooltip1"), resources.GetString("CopyButton.SuperTooltip2"), My.Resources.clipboard_copy_32x32, CType(resources.GetObject("CopyButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("CopyButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'Cancel_Button
         '

@@ -34,6 +34,10 @@ End Class
 Public Class ExplosiveComboCellEditorExplosiveFacade
     Public ReadOnly Property Explosive As Explosive
 
+    Public Sub New(explosive As Explosive)
+        Me.Explosive = explosive
+    End Sub
+
     Public ReadOnly Property DatabaseID As String
         Get
             If Explosive Is Nothing Then Return String.Empty

@@ -35,6 +35,29 @@ Public Class ExtendContractHoles
 
     Private holelength_offset As Double
 
+    ''' <summary>
+    ''' Previews a change of length of the ring's editable holes, measured from their toes or from where they meet
+    ''' a chosen wireframe; Cancel gives the ring back its holes as they were.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, ringEntity As RingEntity)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        m_ring_entity = ringEntity
+        m_ring = ringEntity.Ring
+        m_length_converter = New LengthConverter(1)
+        m_message_boxheight = Height
+        m_message_boxheight_one_line = Height + NotificationLabel.Height
+        ControlExtensions.Initialize(tbLengthInput, m_length_converter, 1, 3, _global.ActiveProject.Metric, 3)
+        tbLengthInput.DataBindings.Add(New Binding("Value", Me, PI_HOLE_LENGTH_OFFSET, True, DataSourceUpdateMode.OnPropertyChanged))
+        cbo_from.Initialize(GetType(MeasureFromType), MeasureFromType.HoleToe)
+        WireframeComboTree1.Meshes = New AegisMeshList(Extensions.ProjectExtensions.GetAllMeshes(_global.ActiveProject))
+        WireframeComboTree1.BuildTreeMesh()
+        WireframeComboTree1.Enabled = False
+        AddHandler Me.FormClosing, AddressOf ExtendContractHoles_FormClosing
+        AddHandler Me.HelpButtonClicked, AddressOf HelpButton1_Click
+        ShowMessage(NotificationLabel.ImageType.None, String.Empty)
+    End Sub
+
 
     ''' <summary>
     ''' Setting the offset reruns the preview at once in the selected mode. In mesh mode with no

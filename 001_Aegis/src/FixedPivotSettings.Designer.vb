@@ -137,24 +137,24 @@ Partial Class FixedPivotSettings
         'UseFixedPivotsCheckBox
         '
         Me.UseFixedPivotsCheckBox.Name = "UseFixedPivotsCheckBox"
-        Me.SuperTooltip1.SetSuperTooltip(Me.UseFixedPivotsCheckBox, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("UseFixedPivotsCheckBox.SuperTooltip"), resources.GetString("UseFixedPivotsCheckBox.SuperTooltip1"), resources.GetString("UseFixedPivotsCheckBox.SuperTooltip2"), My.Resources.Iconlar.fixed_pivots_64x64, CType(resources.GetObject("UseFixedPivotsCheckBox.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("UseFixedPivotsCheckBox.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.UseFixedPivotsCheckBox, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("UseFixedPivotsCheckBox.SuperTooltip"), resources.GetString("UseFixedPivotsCheckBox.SuperTooltip1"), resources.GetString("UseFixedPivotsCheckBox.SuperTooltip2"), My.Resources.fixed_pivots_64x64, CType(resources.GetObject("UseFixedPivotsCheckBox.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("UseFixedPivotsCheckBox.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         resources.ApplyResources(Me.UseFixedPivotsCheckBox, "UseFixedPivotsCheckBox")
         '
         'AddRowButton
         '
         Me.AddRowButton.BeginGroup = True
-        Me.AddRowButton.Image = My.Resources.Iconlar.cells_row_add_32x32
+        Me.AddRowButton.Image = My.Resources.cells_row_add_32x32
         Me.AddRowButton.Name = "AddRowButton"
         Me.AddRowButton.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.AddRowButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("AddRowButton.SuperTooltip"), resources.GetString("AddRowButton.SuperTooltip1"), resources.GetString("AddRowButton.SuperTooltip2"), My.Resources.Iconlar.cells_row_add_32x32, CType(resources.GetObject("AddRowButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("AddRowButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.AddRowButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("AddRowButton.SuperTooltip"), resources.GetString("AddRowButton.SuperTooltip1"), resources.GetString("AddRowButton.SuperTooltip2"), My.Resources.cells_row_add_32x32, CType(resources.GetObject("AddRowButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("AddRowButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         resources.ApplyResources(Me.AddRowButton, "AddRowButton")
         '
         'RemoveRowButton
         '
-        Me.RemoveRowButton.Image = My.Resources.Iconlar.cells_row_delete_32x32
+        Me.RemoveRowButton.Image = My.Resources.cells_row_delete_32x32
         Me.RemoveRowButton.Name = "RemoveRowButton"
         Me.RemoveRowButton.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.RemoveRowButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("RemoveRowButton.SuperTooltip"), resources.GetString("RemoveRowButton.SuperTooltip1"), resources.GetString("RemoveRowButton.SuperTooltip2"), My.Resources.Iconlar.cells_row_delete_32x32, CType(resources.GetObject("RemoveRowButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("RemoveRowButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.RemoveRowButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("RemoveRowButton.SuperTooltip"), resources.GetString("RemoveRowButton.SuperTooltip1"), resources.GetString("RemoveRowButton.SuperTooltip2"), My.Resources.cells_row_delete_32x32, CType(resources.GetObject("RemoveRowButton.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("RemoveRowButton.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         resources.ApplyResources(Me.RemoveRowButton, "RemoveRowButton")
         '
         'SuperTooltip1

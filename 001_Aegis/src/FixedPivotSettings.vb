@@ -5,6 +5,19 @@ Public Class FixedPivotSettings
     Implements INotifyPropertyChanged
     Private _drill_rig As UUBase.Common.Core.DrillRig
 
+    ''' <summary>
+    ''' The fixed pivots of the drill rig (position and most holes each) and whether the rig uses them; OK writes
+    ''' them to the rig. forExistingRings tells that the rig's rings exist already (the caller re-drills them).
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, drillRig As UUBase.Common.Core.DrillRig, forExistingRings As Boolean)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _drill_rig = drillRig
+        If drillRig IsNot Nothing Then UseFixedPivotsCheckBox.Checked = drillRig.UseFixedPivots
+        AddHandler PivotGrid.RowSetDefaultValues, AddressOf _Grid_PrimaryGrid_RowSetDefaultValues
+        _LoadFixedPivots()
+    End Sub
+
     Private Sub _ButtonItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AddRowButton.Click
         ' New rows hold Double, Double, Integer so that GetCellValue's DirectCast matches each
         ' column's type.

@@ -8,6 +8,18 @@ Public Class FlipMultipleRings
 
     Dim emptyRingSetMessage As Boolean
 
+    ''' <summary>Flips the checked rings of the active ring set; the active ring is checked at first.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        Dim ringSet As RingSet = _global.ActiveProject.ActiveScenario.ActiveRingSet
+        ringSelectionControl.RingSet = ringSet
+        ringSelectionControl.SelectedRing = ringSet.SelectedRing
+        emptyRingSetMessage = ringSet.RingEntities.Count = 0
+        AddHandler ringSelectionControl.Rings.CollectionChanged, AddressOf ringSelectionControl_Rings_CollectionChanged
+        OkButton.Enabled = False
+    End Sub
+
     ''' <summary>
     ''' Reset the picks to just the active ring when the dialog opens. This is skipped only while
     ''' emptyRingSetMessage is True.
@@ -136,7 +148,7 @@ Public Class FlipMultipleRings
 
     Private Function HasRingsWithModifiedDepth() As Boolean
         Dim modifiedRings = From s In Me.ringSelectionControl.Rings _
-            Where Math.Abs(s.Dump) > 0.0001 AndAlso s.EditState <> RingEntity.EditStates.Default
+            Where Math.Abs(s.Dump) > 0.0001 AndAlso s.EditState <> RingEntity.EditStates.Unedited
         modifiedRings = modifiedRings.OrderBy(Function(s) s.Id)
 
         Dim msgStringBuilder As New Text.StringBuilder()

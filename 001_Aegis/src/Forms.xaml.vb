@@ -72,7 +72,7 @@ Partial Public Class Main
                         If renameDialog.DialogResult = DialogResult.OK Then
                             ' The first check uses = on ID, but renamed IDs are checked with
                             ' IEquals.
-                            If templateSet.Where(Function(r) r.ID.IEquals(renameDialog.Id)).Count > 0 Then
+                            If templateSet.Where(Function(r) String.Equals(r.ID, renameDialog.Id, StringComparison.OrdinalIgnoreCase)).Count > 0 Then
 
                                 Dim msg = My.Resources.UI_Strings.str_report_template_with_that_name
                                 MessageBox.Show(Me, msg, My.Resources.UI_Strings.str_Duplicate_Name, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -192,7 +192,7 @@ Partial Public Class Main
                 ' SaveProject can leave the project dirty, for example when the save fails or is
                 ' cancelled. That is returned as Cancel so the exit stops and the changes are not
                 ' lost.
-                Me.SaveProject(False)
+                Me.SaveAs(False)
                 If (myu.ActiveProject.IsDirty) Then
                     Return DialogResult.Cancel
                 End If
@@ -265,7 +265,7 @@ Partial Public Class Main
         Try
             DotNetBarManager1.LayoutDefinition = layout
         Catch ex As Exception
-            LoadDockingLayoutWIthFallBack()
+            ResetLayout()
         End Try
     End Sub
 
@@ -294,7 +294,7 @@ Partial Public Class Main
             Dim fileName = UUBase.Common.files.Paths.GenerateNewFileName(recoveryfolder, myu.ActiveProject.Header.Id, ProjectConstants.ProjectFileExtension)
             fileName = Paths.MakeSafeFilename(fileName, "_"c)
 
-            myu.ActiveProject.saveAs(Path.Combine(recoveryfolder, fileName), calmeZo.Aegis.Base.Version.VERSION_CURRENT)
+            myu.ActiveProject.saveAs(Path.Combine(recoveryfolder, fileName), calmeZo.Aegis.Base.Version.MostRecent)
             myu.ActiveProject.Header.Id = projid
             myu.ActiveProject.Header.Location = projectLocation
 
@@ -391,6 +391,12 @@ Partial Public Class Main
     Private Sub CreateRingsetByFileFormatMenuItem_Click(sender As Object, e As EventArgs)
 
         ImportDrillholesByPolygon()
+    End Sub
+
+    ''' <summary>Rings of a drill-hole file (Datamine or CSV) brought into the active scenario as a new ring set.</summary>
+    Private Sub ImportDrillholesByPolygon()
+        If myu.ActiveProject?.ActiveScenario Is Nothing Then Return
+        Call New ImportRings(myu, myu.ActiveProject.ActiveScenario, Me).Show()
     End Sub
 
 End Class

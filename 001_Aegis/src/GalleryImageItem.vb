@@ -23,6 +23,33 @@ Public Class GalleryImageItem
     Private mId As String
     Private Const OversamplingFactor As Int32 = 2
 
+    ''' <summary>An entry read back from a gallery file.</summary>
+    Public Sub New(ByVal inputStream As Stream)
+        MyBase.New()
+        ReadFromStream(inputStream)
+    End Sub
+
+    ''' <summary>
+    ''' An entry made of report items: its thumbnail (48 x 48) and preview (256 x 256) are drawn
+    ''' from the items at once, within the bounds the rectangular items cover.
+    ''' </summary>
+    Public Sub New(ByVal items As IEnumerable(Of IReportItem), ByVal id As String, ByVal description As String)
+        MyBase.New(items)
+        mId = id
+        mDescription = description
+        minX = Single.MaxValue : minY = Single.MaxValue
+        maxX = Single.MinValue : maxY = Single.MinValue
+        For Each item In Me.OfType(Of IRectangularReportItem)()
+            UpdateBoundary(item.Location)
+            UpdateBoundary(item.Location + item.Size)
+        Next
+        If minX > maxX Then
+            minX = 0 : minY = 0 : maxX = 0 : maxY = 0
+        End If
+        mThumbNail = generateThumbnail(48, 48)
+        mPreview = generateThumbnail(256, 256)
+    End Sub
+
     Private Sub UpdateBoundary(ByVal p As PointF)
         minX = Math.Min(minX, p.X)
         maxX = Math.Max(maxX, p.X)

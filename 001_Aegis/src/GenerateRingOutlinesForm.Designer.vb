@@ -377,7 +377,7 @@ Partial Class GenerateRingOutlinesForm
         Me.dui_right_offset.LeaveSpaceForPushButton = False
         resources.ApplyResources(Me.dui_right_offset, "dui_right_offset")
         Me.dui_right_offset.Name = "dui_right_offset"
-        Me.dui_right_offset.NumberOfSignificantDigits = 0
+        Me.dui_right_offset.DisplayedDigits = 0
         Me.dui_right_offset.PushButtonImage = CType(resources.GetObject("dui_right_offset.PushButtonImage"), System.Drawing.Image)
         Me.dui_right_offset.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.SetToZero
         '
@@ -396,7 +396,7 @@ Partial Class GenerateRingOutlinesForm
         Me.dui_left_offset.LeaveSpaceForPushButton = False
         resources.ApplyResources(Me.dui_left_offset, "dui_left_offset")
         Me.dui_left_offset.Name = "dui_left_offset"
-        Me.dui_left_offset.NumberOfSignificantDigits = 0
+        Me.dui_left_offset.DisplayedDigits = 0
         Me.dui_left_offset.PushButtonImage = CType(resources.GetObject("dui_left_offset.PushButtonImage"), System.Drawing.Image)
         Me.dui_left_offset.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.SetToZero
         '
@@ -416,7 +416,7 @@ Partial Class GenerateRingOutlinesForm
         resources.ApplyResources(Me.dui_collar_offset, "dui_collar_offset")
         Me.dui_collar_offset.MaxBaseValue = 0.0R
         Me.dui_collar_offset.Name = "dui_collar_offset"
-        Me.dui_collar_offset.NumberOfSignificantDigits = 0
+        Me.dui_collar_offset.DisplayedDigits = 0
         Me.dui_collar_offset.PushButtonImage = CType(resources.GetObject("dui_collar_offset.PushButtonImage"), System.Drawing.Image)
         Me.dui_collar_offset.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.SetToZero
         '
@@ -429,7 +429,7 @@ Partial Class GenerateRingOutlinesForm
         Me.dui_toe_offset.LeaveSpaceForPushButton = False
         resources.ApplyResources(Me.dui_toe_offset, "dui_toe_offset")
         Me.dui_toe_offset.Name = "dui_toe_offset"
-        Me.dui_toe_offset.NumberOfSignificantDigits = 0
+        Me.dui_toe_offset.DisplayedDigits = 0
         Me.dui_toe_offset.PushButtonImage = CType(resources.GetObject("dui_toe_offset.PushButtonImage"), System.Drawing.Image)
         Me.dui_toe_offset.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.SetToZero
         '

@@ -168,12 +168,12 @@ Public Class GenerateRingOutlinesForm
 
     Private Sub HandleDecreaseDigitsEvent(sender As Object, e As EventArgs) Handles btn_decrease_digits.Click
         Controller.DecreaseDecimalDigits()
-        Me.ChangeNumberOfDecimals(Controller.NumDecimalDigits)
+        ControlExtensions.ChangeNumberOfDecimals(Me, Controller.NumDecimalDigits)
     End Sub
 
     Private Sub HandleIncreaseDigitsEvent(sender As Object, e As EventArgs) Handles btn_increase_digits.Click
         Controller.IncreaseDecimalDigits()
-        Me.ChangeNumberOfDecimals(Controller.NumDecimalDigits)
+        ControlExtensions.ChangeNumberOfDecimals(Me, Controller.NumDecimalDigits)
     End Sub
 
     Private Sub ShowHelpEvent(sender As Object, e As CancelEventArgs) Handles Me.HelpButtonClicked

@@ -64,7 +64,7 @@ Partial Class HoleGridControl
         'btn_settings
         '
         Me.btn_settings.AutoExpandOnClick = True
-        Me.btn_settings.Image = My.Resources.UI_Images.settings_options_16x16
+        Me.btn_settings.Image = My.Resources.settings_options_16x16
         Me.btn_settings.Name = "btn_settings"
         Me.btn_settings.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.btn_trailing_zeros, Me.Units, Me.btn_units_metric, Me.btn_units_imperial, Me.btn_units_project, Me.btn_units_columns, Me.LabelItem1, Me.btn_more_options})
         resources.ApplyResources(Me.btn_settings, "btn_settings")
@@ -126,39 +126,39 @@ Partial Class HoleGridControl
         '
         'btn_more_options
         '
-        Me.btn_more_options.Image = My.Resources.UI_Images.settings_options_16x16
+        Me.btn_more_options.Image = My.Resources.settings_options_16x16
         Me.btn_more_options.Name = "btn_more_options"
         resources.ApplyResources(Me.btn_more_options, "btn_more_options")
         '
         'btn_copy
         '
-        Me.btn_copy.Image = My.Resources.UI_Images.clipboard_copy
+        Me.btn_copy.Image = My.Resources.clipboard_copy
         Me.btn_copy.Name = "btn_copy"
         Me.btn_copy.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.btn_copy_excell, Me.btn_copy_csv})
         resources.ApplyResources(Me.btn_copy, "btn_copy")
         '
         'btn_copy_excell
         '
-        Me.btn_copy_excell.Image = My.Resources.UI_Images.clipboard_copy_tsv_16x16
+        Me.btn_copy_excell.Image = My.Resources.clipboard_copy_tsv_16x16
         Me.btn_copy_excell.Name = "btn_copy_excell"
         resources.ApplyResources(Me.btn_copy_excell, "btn_copy_excell")
         '
         'btn_copy_csv
         '
-        Me.btn_copy_csv.Image = My.Resources.UI_Images.clipboard_copy_csv_16x16
+        Me.btn_copy_csv.Image = My.Resources.clipboard_copy_csv_16x16
         Me.btn_copy_csv.Name = "btn_copy_csv"
         resources.ApplyResources(Me.btn_copy_csv, "btn_copy_csv")
         '
         'btn_increase_digits
         '
         Me.btn_increase_digits.BeginGroup = True
-        Me.btn_increase_digits.Image = My.Resources.UI_Images.decimal_increase_16x16
+        Me.btn_increase_digits.Image = My.Resources.decimal_increase_16x16
         Me.btn_increase_digits.Name = "btn_increase_digits"
         resources.ApplyResources(Me.btn_increase_digits, "btn_increase_digits")
         '
         'btn_decrease_digits
         '
-        Me.btn_decrease_digits.Image = My.Resources.UI_Images.decimal_decrease_16x16
+        Me.btn_decrease_digits.Image = My.Resources.decimal_decrease_16x16
         Me.btn_decrease_digits.Name = "btn_decrease_digits"
         resources.ApplyResources(Me.btn_decrease_digits, "btn_decrease_digits")
         '
@@ -183,7 +183,7 @@ Partial Class HoleGridControl
         'btn_help
         '
         Me.btn_help.BeginGroup = True
-        Me.btn_help.Image = My.Resources.UI_Images.help_16x16
+        Me.btn_help.Image = My.Resources.help_16x16
         Me.btn_help.Name = "btn_help"
         resources.ApplyResources(Me.btn_help, "btn_help")
         '

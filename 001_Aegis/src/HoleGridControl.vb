@@ -472,7 +472,7 @@ Public Class HoleGridControl
         ' Column units follow the same rule, so each column uses its ColumnSpecificUnit from
         ' settings.
         If Not Me.btn_units_columns.Checked Then
-            Me.HoleGridViewModel.Settings.Units = AwesomeGridEnumerations.GridUnits.Column
+            Me.HoleGridViewModel.Settings.Units = AwesomeGridEnumerations.GridUnits.ColumnSpecific
         End If
     End Sub
 

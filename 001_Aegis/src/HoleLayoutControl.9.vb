@@ -267,7 +267,7 @@ Partial Public Class HoleLayoutControl
                     ' Only holes whose plane normal is parallel to the selected ring's normal
                     ' count as neighbours; their count decides how the pivot and insert index
                     ' are chosen.
-                    adjacentHoles = _ringEntity.Ring.Holes.Where(Function(x) (x.getPlane().GetNormal().IsParallel(_selectedRing.getPlane().GetNormal())))
+                    adjacentHoles = _ringEntity.Ring.Holes.Where(Function(x) (x.getPlane().GetNormal().IsParallelTo(_selectedRing.getPlane().GetNormal())))
 
                 End If
 

@@ -6,6 +6,10 @@ Public Class HolePositionComparer
 
     Private ring As RingEntity
 
+    Public Sub New(ByVal ring As RingEntity)
+        Me.ring = ring
+    End Sub
+
     Public Function Compare(h1 As Hole, h2 As Hole) As Integer Implements IComparer(Of Hole).Compare
         If ring Is Nothing Then Throw New Exception("")
 

@@ -154,7 +154,7 @@ Public Module HolePositioningExtensions
 
         For Each kvp As KeyValuePair(Of Double, List(Of UUBase.Common.Core.Hole)) In sorted_holes_dist_dictionary
             Dim holes_lst As List(Of UUBase.Common.Core.Hole) = kvp.Value
-            holes_lst.Sort(New UUBase.Common.Sorting.HoleNameNaturalSortComparer(True))
+            holes_lst.Sort(Function(a, b) UUBase.Common.Sorting.NaturalSortComparer.CompareNatural(a.Id, b.Id))
             For Each hole As UUBase.Common.Core.Hole In holes_lst
                 sorted_holes_ccw.Add(hole)
             Next
@@ -234,7 +234,7 @@ Public Module HolePositioningExtensions
             ' Walks the before list from its last entry to its first, so each marker is spaced
             ' from the one placed just before it. The last entry is spaced from reference_hole.
             For indx As Integer = holes_sorted_ccw.Count - 1 To 0 Step -1
-                new_orig_screen_pos = getReferenceLineAwareOriginalScreenPosition(holes_sorted_ccw, reference_point, collarPlane, new_orig_screen_pos, plane, viewport)
+                new_orig_screen_pos = getReferenceLineAwareOriginalScreenPosition(holes_sorted_ccw, reference_point, collarPlane, plane, viewport, new_orig_screen_pos)
                 'new orig screenpos
                 Dim next_hole As UUBase.Common.Core.Hole
                 If indx = holes_sorted_ccw.Count - 1 Then
@@ -333,7 +333,7 @@ Public Module HolePositioningExtensions
             ' Walks forward from the reference hole. Each marker is spaced from the previous list
             ' entry, and the first one from reference_hole.
             For indx As Integer = 0 To holes_unsort_ccw.Count - 1
-                new_orig_screen_pos = getReferenceLineAwareOriginalScreenPosition(holes_unsort_ccw, reference_point, collarPlane, new_orig_screen_pos, plane, viewport)
+                new_orig_screen_pos = getReferenceLineAwareOriginalScreenPosition(holes_unsort_ccw, reference_point, collarPlane, plane, viewport, new_orig_screen_pos)
                 'new orig screenpos
                 Dim prev_hole As UUBase.Common.Core.Hole
                 If indx = 0 Then

@@ -8,6 +8,10 @@ Public Class HullReadyEventArgs : Inherits EventArgs
     ''' </summary>
     Private _mesh As Mesh 'if mesh is nothing here, we gave up computing the mesh.
 
+    Public Sub New(mesh As Mesh)
+        _mesh = mesh
+    End Sub
+
 
     ''' <summary>
     ''' Handlers must check for Nothing before drawing, since Nothing means no hull was produced.

@@ -29,6 +29,11 @@ Public Interface IParentForm
     ''' Whether the parent's controls take input: a child form turns them off while it is open.
     ''' </summary>
     Property ControlsEnabled As Boolean
+
+    ''' <summary>
+    ''' The parent's bottom-right corner, near which some child forms place themselves.
+    ''' </summary>
+    ReadOnly Property BottomRight As System.Drawing.Point
 #End Region
 
 End Interface

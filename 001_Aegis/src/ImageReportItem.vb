@@ -10,6 +10,18 @@ Public Class ImageReportItem
   Inherits BorderReportItem
   Implements IDisposable
 
+  ''' <summary>An item with no image yet, keeping the image's aspect ratio.</summary>
+  Public Sub New()
+    _keepAspectRatio = True
+    _imageIndex = -1
+  End Sub
+
+  ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+  Public Sub New(inputStream As System.IO.Stream)
+    Me.New()
+    ReadFromStream(inputStream)
+  End Sub
+
   Private _CURRENT_VERSION As Integer
   Public Const IMAGE_PROPERTY_IDENTIFIER As String = "Image"
   Protected _image As Image

@@ -21,12 +21,6 @@ Public Class ImportPolylineForm
         AddHandler fileNameStromaTextbox.Click, AddressOf fileNameStromaTextbox_Click
         AddHandler HelpButtonClicked, AddressOf OpenFileForm_HelpButtonClicked
     End Sub
-
-    Private ReadOnly Property ActiveProject As Project
-        Get
-            Return _global.ActiveProject
-        End Get
-    End Property
     ''' <summary>
     ''' Each selected file is handled on its own. Missing files and unmatched extensions add
     ''' nothing, and the extension match ignores case.

@@ -205,7 +205,7 @@ Partial Class IndeterminateDrillingParametersControl
         'PictureBox1
         '
         resources.ApplyResources(Me.PictureBox1, "PictureBox1")
-        Me.PictureBox1.Image = My.Resources.Icons.drill_database_48x48
+        Me.PictureBox1.Image = My.Resources.drill_database_48x48
         Me.PictureBox1.Name = "PictureBox1"
         Me.PictureBox1.TabStop = False
         '

@@ -192,14 +192,14 @@ Public Class IndeterminateDrillingParametersControl
         evenStaggerRadioButton.Checked = (dicingParameter = 1)
         noStaggerRadioButton.Checked = (dicingParameter = -1)
 
-        holeDiameterLabel.Text = If(_displayBaseUnits, str_mm, str_in)
+        holeDiameterLabel.Text = If(_displayBaseUnits, My.Resources.UI_Strings.str_mm, My.Resources.UI_Strings.str_in)
 
         ' The combo is unbound first, so without a drill rig it stays empty.
         holeDiameterSandComboControl.DataSource = Nothing
         If Not _drill Is Nothing Then
             Dim diameters As IEnumerable(Of ComboBoxDataView(Of Double)) = _drill.AvailableHoleDiameters.Select(
                 Function(diameter As DrillRigHoleDiameter) New ComboBoxDataView(Of Double) With {
-                    .Display = If(_displayBaseUnits, diameter.HoleDiameter.ToString, Length.Convert(diameter.HoleDiameter, Length.Unit.Meter, Length.Unit.Millimeter).ToString(str_mm)),
+                    .Display = If(_displayBaseUnits, diameter.HoleDiameter.ToString, Length.Convert(diameter.HoleDiameter, Length.Unit.Meter, Length.Unit.Millimeter).ToString(My.Resources.UI_Strings.str_mm)),
                     .Value = diameter.HoleDiameter
                 })
 

@@ -166,14 +166,14 @@ Public Class IsoSurfaceSegmentMesher
                              Dim soil_elements = 0
                              Dim voxel_column_definition = voxel_rock_definition.unpackSlice(voxel_column)
                              Dim i = voxel_rock_definition.XRes - 1
-                             For j = 0 To i
+                             For j As Integer = 0 To i
                                  ' Return leaves only this slice, and the check after the loop
                                  ' turns a cancel into an OperationCanceledException.
                                  If token.IsCancellationRequested Then
                                      Return
                                  End If
                                  Dim k1 = voxel_rock_definition.ZRes - 1
-                                 For k = 0 To k1
+                                 For k As Integer = 0 To k1
                                      If voxel_column_definition(j, k) = 0 Then
                                          ' The strain array is x-fastest, then y (slice), then z;
                                          ' with XRes=10 and YRes=20, cell (j=3, slice 2, k=1) is

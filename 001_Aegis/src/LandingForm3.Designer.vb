@@ -46,43 +46,43 @@ Partial Class LandingForm3
         '
         Me.NewProjectButton.BeginGroup = True
         Me.NewProjectButton.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.NewProjectButton.Image = Global.Aegis.My.Resources.ToolBarImages.project_new_32x32
+        Me.NewProjectButton.Image = Global.Aegis.My.Resources.Resources.project_new_32x32
         Me.NewProjectButton.ImageListSizeSelection = DevComponents.DotNetBar.eButtonImageListSelection.NotSet
         Me.NewProjectButton.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.NewProjectButton.Name = "NewProjectButton"
         Me.NewProjectButton.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.NewProjectButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("NewProjectButton.SuperTooltip"), resources.GetString("NewProjectButton.SuperTooltip1"), resources.GetString("NewProjectButton.SuperTooltip2"), Global.Aegis.My.Resources.ToolBarImages.project_new_tooltip, Global.Aegis.My.Resources.ToolBarImages.project_new_tooltip, CType(resources.GetObject("NewProjectButton.SuperTooltip3"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("NewProjectButton.SuperTooltip4"), Boolean), CType(resources.GetObject("NewProjectButton.SuperTooltip5"), Boolean), CType(resources.GetObject("NewProjectButton.SuperTooltip6"), System.Drawing.Size)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.NewProjectButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("NewProjectButton.SuperTooltip"), resources.GetString("NewProjectButton.SuperTooltip1"), resources.GetString("NewProjectButton.SuperTooltip2"), Global.Aegis.My.Resources.Resources.project_new_tooltip, Global.Aegis.My.Resources.Resources.project_new_tooltip, CType(resources.GetObject("NewProjectButton.SuperTooltip3"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("NewProjectButton.SuperTooltip4"), Boolean), CType(resources.GetObject("NewProjectButton.SuperTooltip5"), Boolean), CType(resources.GetObject("NewProjectButton.SuperTooltip6"), System.Drawing.Size)))
         resources.ApplyResources(Me.NewProjectButton, "NewProjectButton")
         '
         'OpenProjectButton
         '
-        Me.OpenProjectButton.Image = Global.Aegis.My.Resources.ToolBarImages.project_open_32x32
+        Me.OpenProjectButton.Image = Global.Aegis.My.Resources.Resources.project_open_32x32
         Me.OpenProjectButton.ImageListSizeSelection = DevComponents.DotNetBar.eButtonImageListSelection.NotSet
         Me.OpenProjectButton.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.OpenProjectButton.Name = "OpenProjectButton"
         Me.OpenProjectButton.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.OpenProjectButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("OpenProjectButton.SuperTooltip"), resources.GetString("OpenProjectButton.SuperTooltip1"), resources.GetString("OpenProjectButton.SuperTooltip2"), Global.Aegis.My.Resources.ToolBarImages.project_open_32x32, Global.Aegis.My.Resources.ToolBarImages.project_open_32x32, CType(resources.GetObject("OpenProjectButton.SuperTooltip3"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("OpenProjectButton.SuperTooltip4"), Boolean), CType(resources.GetObject("OpenProjectButton.SuperTooltip5"), Boolean), CType(resources.GetObject("OpenProjectButton.SuperTooltip6"), System.Drawing.Size)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.OpenProjectButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("OpenProjectButton.SuperTooltip"), resources.GetString("OpenProjectButton.SuperTooltip1"), resources.GetString("OpenProjectButton.SuperTooltip2"), Global.Aegis.My.Resources.Resources.project_open_32x32, Global.Aegis.My.Resources.Resources.project_open_32x32, CType(resources.GetObject("OpenProjectButton.SuperTooltip3"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("OpenProjectButton.SuperTooltip4"), Boolean), CType(resources.GetObject("OpenProjectButton.SuperTooltip5"), Boolean), CType(resources.GetObject("OpenProjectButton.SuperTooltip6"), System.Drawing.Size)))
         resources.ApplyResources(Me.OpenProjectButton, "OpenProjectButton")
         '
         'DatabaseButton
         '
         Me.DatabaseButton.BeginGroup = True
-        Me.DatabaseButton.Image = Global.Aegis.My.Resources.ToolBarImages.database_open_32x32
+        Me.DatabaseButton.Image = Global.Aegis.My.Resources.Resources.database_open_32x32
         Me.DatabaseButton.ImageListSizeSelection = DevComponents.DotNetBar.eButtonImageListSelection.NotSet
         Me.DatabaseButton.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.DatabaseButton.Name = "DatabaseButton"
         Me.DatabaseButton.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.DatabaseButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("DatabaseButton.SuperTooltip"), resources.GetString("DatabaseButton.SuperTooltip1"), resources.GetString("DatabaseButton.SuperTooltip2"), Global.Aegis.My.Resources.ToolBarImages.database_open_32x32, Global.Aegis.My.Resources.ToolBarImages.project_open_32x32, CType(resources.GetObject("DatabaseButton.SuperTooltip3"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("DatabaseButton.SuperTooltip4"), Boolean), CType(resources.GetObject("DatabaseButton.SuperTooltip5"), Boolean), CType(resources.GetObject("DatabaseButton.SuperTooltip6"), System.Drawing.Size)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.DatabaseButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("DatabaseButton.SuperTooltip"), resources.GetString("DatabaseButton.SuperTooltip1"), resources.GetString("DatabaseButton.SuperTooltip2"), Global.Aegis.My.Resources.Resources.database_open_32x32, Global.Aegis.My.Resources.Resources.project_open_32x32, CType(resources.GetObject("DatabaseButton.SuperTooltip3"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("DatabaseButton.SuperTooltip4"), Boolean), CType(resources.GetObject("DatabaseButton.SuperTooltip5"), Boolean), CType(resources.GetObject("DatabaseButton.SuperTooltip6"), System.Drawing.Size)))
         resources.ApplyResources(Me.DatabaseButton, "DatabaseButton")
         '
         'Break2DButton
         '
-        Me.Break2DButton.Image = Global.Aegis.My.Resources.ToolBarImages.break_workbook_32x32
+        Me.Break2DButton.Image = Global.Aegis.My.Resources.Resources.break_workbook_32x32
         Me.Break2DButton.ImageListSizeSelection = DevComponents.DotNetBar.eButtonImageListSelection.NotSet
         Me.Break2DButton.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.Break2DButton.Name = "Break2DButton"
         Me.Break2DButton.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.Break2DButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("Break2DButton.SuperTooltip"), resources.GetString("Break2DButton.SuperTooltip1"), resources.GetString("Break2DButton.SuperTooltip2"), Global.Aegis.My.Resources.ToolBarImages.WorkflowWorkboock, Global.Aegis.My.Resources.ToolBarImages.WorkflowWorkboock, CType(resources.GetObject("Break2DButton.SuperTooltip3"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("Break2DButton.SuperTooltip4"), Boolean), CType(resources.GetObject("Break2DButton.SuperTooltip5"), Boolean), CType(resources.GetObject("Break2DButton.SuperTooltip6"), System.Drawing.Size)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.Break2DButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("Break2DButton.SuperTooltip"), resources.GetString("Break2DButton.SuperTooltip1"), resources.GetString("Break2DButton.SuperTooltip2"), Global.Aegis.My.Resources.Resources.WorkflowWorkboock, Global.Aegis.My.Resources.Resources.WorkflowWorkboock, CType(resources.GetObject("Break2DButton.SuperTooltip3"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("Break2DButton.SuperTooltip4"), Boolean), CType(resources.GetObject("Break2DButton.SuperTooltip5"), Boolean), CType(resources.GetObject("Break2DButton.SuperTooltip6"), System.Drawing.Size)))
         resources.ApplyResources(Me.Break2DButton, "Break2DButton")
         '
         'PanelEx1

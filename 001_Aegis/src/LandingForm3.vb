@@ -26,11 +26,19 @@ Public Class LandingForm3
         End Get
     End Property
 
-    Private _recentDocuments As BindingList(Of ProjectHeader)
+    Private _recentDocuments As System.ComponentModel.BindingList(Of ProjectHeader)
 
 #End Region
 
 #Region "Methods"
+
+    ''' <summary>The start screen over the program's settings: their recent projects listed, their licence followed.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        SetupRecentDocumentsGrid()
+        AddHandler _global.PropertyChanged, AddressOf OnGlobalSettingsPropertyChanged
+    End Sub
 
     Private Sub SetupRecentDocumentsGrid()
         Dim locationColumn = New GridColumn(My.Resources.UI_Strings.str_Location) With {
@@ -82,7 +90,7 @@ Public Class LandingForm3
 
         ' BindingList wraps _global.RecentDocuments rather than copying it, so removing through
         ' _recentDocuments also removes from the global list and notifies the grid.
-        _recentDocuments = New BindingList(Of ProjectHeader)(_global.RecentDocuments)
+        _recentDocuments = New System.ComponentModel.BindingList(Of ProjectHeader)(_global.RecentDocuments)
 
         With recentDocumentsGrid.PrimaryGrid
             .MultiSelect = True
@@ -282,7 +290,7 @@ Public Class LandingForm3
         End If
         Dim count As Integer = 1
 
-        For Each license In handler.Licenses
+        For Each license As Byte() In handler.Licenses
             ' Each license is written as raw bytes to 1_License.ascii, 2_License.ascii and so on.
             Dim licenseFile = Path.Combine(outputDir, String.Format("{0}_{1}", count, "License.ascii"))
 
@@ -338,7 +346,7 @@ Public Class LandingForm3
                 End If
                 ' The project is saved in the current format and then reloaded from disk, so the
                 ' active project is bound to the extracted file.
-                handler.CurrentProject.saveAs(projectFile, calmeZo.Aegis.Base.Version.Current)
+                handler.CurrentProject.saveAs(projectFile, calmeZo.Aegis.Base.Version.MostRecent)
                 _global.ActiveProject = Project.LoadFromFile(projectFile, Owner, _global)
             End If
 

@@ -33,8 +33,8 @@ Partial Class LegendForm
         Me.RibbonBar1 = New DevComponents.DotNetBar.RibbonBar()
         Me.btn_DropDown = New DevComponents.DotNetBar.ButtonItem()
         Me.btn_TrailingZero = New DevComponents.DotNetBar.ButtonItem()
-        Me.btn_decrease_digits = New CalteNor.SmallDecreaseDecimalButtonItem()
-        Me.btn_increase_digits = New CalteNor.SmallIncreaseDecimalButtonItem()
+        Me.btn_decrease_digits = New SmallDecreaseDecimalButtonItem()
+        Me.btn_increase_digits = New SmallIncreaseDecimalButtonItem()
         Me.PanelEx1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -136,12 +136,12 @@ Partial Class LegendForm
         'btn_decrease_digits
         '
         Me.btn_decrease_digits.BeginGroup = True
-        Me.btn_decrease_digits.IconSize = CalteNor.SmallDecreaseDecimalButtonItem.IconSizes.Size16
+        Me.btn_decrease_digits.IconSize = SmallDecreaseDecimalButtonItem.IconSizes.Size16
         Me.btn_decrease_digits.Name = "btn_decrease_digits"
         '
         'btn_increase_digits
         '
-        Me.btn_increase_digits.IconSize = CalteNor.SmallIncreaseDecimalButtonItem.IconSizes.Size16
+        Me.btn_increase_digits.IconSize = SmallIncreaseDecimalButtonItem.IconSizes.Size16
         Me.btn_increase_digits.Name = "btn_increase_digits"
         '
         'LegendForm
@@ -165,8 +165,8 @@ Partial Class LegendForm
     Friend WithEvents OKButton As DevComponents.DotNetBar.ButtonX
     Friend WithEvents SuperTooltip1 As DevComponents.DotNetBar.SuperTooltip
     Friend WithEvents legendGrid2 As CalteNor.AwesomeSupergrid
-    Friend WithEvents btn_decrease_digits As CalteNor.SmallDecreaseDecimalButtonItem
-    Friend WithEvents btn_increase_digits As CalteNor.SmallIncreaseDecimalButtonItem
+    Friend WithEvents btn_decrease_digits As SmallDecreaseDecimalButtonItem
+    Friend WithEvents btn_increase_digits As SmallIncreaseDecimalButtonItem
     Friend WithEvents btn_DropDown As DevComponents.DotNetBar.ButtonItem
     Friend WithEvents btn_TrailingZero As DevComponents.DotNetBar.ButtonItem
 End Class

@@ -197,7 +197,7 @@ Partial Class LightTableOptions2
         Me.ls_ahead_charges.FocusCuesEnabled = False
         Me.ls_ahead_charges.Image = CType(resources.GetObject("ls_ahead_charges.Image"), System.Drawing.Image)
         Me.ls_ahead_charges.Name = "ls_ahead_charges"
-        Me.ls_ahead_charges.NoColorText = My.Resources.[Enum].LightTableProperty_NoColor
+        Me.ls_ahead_charges.NoColorText = My.Resources.UI_Strings.LightTableProperty_NoColor
         Me.ls_ahead_charges.SelectedColor = System.Drawing.Color.Blue
         Me.ls_ahead_charges.SelectedDashStyle = System.Drawing.Drawing2D.DashStyle.Dot
         LineStyle1.Color = System.Drawing.Color.Blue
@@ -305,7 +305,7 @@ Partial Class LightTableOptions2
         Me.ls_ahead.FocusCuesEnabled = False
         Me.ls_ahead.Image = CType(resources.GetObject("ls_ahead.Image"), System.Drawing.Image)
         Me.ls_ahead.Name = "ls_ahead"
-        Me.ls_ahead.NoColorText = My.Resources.[Enum].LightTableProperty_NoColor
+        Me.ls_ahead.NoColorText = My.Resources.UI_Strings.LightTableProperty_NoColor
         Me.ls_ahead.SelectedColor = System.Drawing.Color.Blue
         Me.ls_ahead.SelectedDashStyle = System.Drawing.Drawing2D.DashStyle.Dot
         LineStyle2.Color = System.Drawing.Color.Blue
@@ -479,7 +479,7 @@ Partial Class LightTableOptions2
         Me.ls_behind_charges.FocusCuesEnabled = False
         Me.ls_behind_charges.Image = CType(resources.GetObject("ls_behind_charges.Image"), System.Drawing.Image)
         Me.ls_behind_charges.Name = "ls_behind_charges"
-        Me.ls_behind_charges.NoColorText = My.Resources.[Enum].LightTableProperty_NoColor
+        Me.ls_behind_charges.NoColorText = My.Resources.UI_Strings.LightTableProperty_NoColor
         Me.ls_behind_charges.SelectedColor = System.Drawing.Color.Blue
         Me.ls_behind_charges.SelectedDashStyle = System.Drawing.Drawing2D.DashStyle.Dot
         LineStyle3.Color = System.Drawing.Color.Blue
@@ -618,7 +618,7 @@ Partial Class LightTableOptions2
         Me.ls_behind.FocusCuesEnabled = False
         Me.ls_behind.Image = CType(resources.GetObject("ls_behind.Image"), System.Drawing.Image)
         Me.ls_behind.Name = "ls_behind"
-        Me.ls_behind.NoColorText = My.Resources.[Enum].LightTableProperty_NoColor
+        Me.ls_behind.NoColorText = My.Resources.UI_Strings.LightTableProperty_NoColor
         Me.ls_behind.SelectedColor = System.Drawing.Color.Blue
         Me.ls_behind.SelectedDashStyle = System.Drawing.Drawing2D.DashStyle.Dot
         LineStyle4.Color = System.Drawing.Color.Blue

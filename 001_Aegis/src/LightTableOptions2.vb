@@ -35,6 +35,29 @@ Public Class LightTableOptions2
     End Sub
 
     ''' <summary>
+    ''' The light table of the theme: how many rings ahead of and behind the active ring are shown (for holes
+    ''' and for charges) and their line styles, changed at once and given back unless the form is closed with
+    ''' OK; the rings they are for the active ring now are listed.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        Dim settings As LightTableSettings = _global.Theme.LightTableProperties
+        lightTableSetting = settings.Clone()
+        ii_ahead.DataBindings.Add("Value", settings, LightTableSettings.PI_LIGHTTABLERINGSAHEAD, False, DataSourceUpdateMode.OnPropertyChanged)
+        ii_behind.DataBindings.Add("Value", settings, LightTableSettings.PI_LIGHTTABLERINGSBEHIND, False, DataSourceUpdateMode.OnPropertyChanged)
+        ii_ahead_charges.DataBindings.Add("Value", settings, LightTableSettings.PI_LIGHTTABLERINGSAHEAD_CHARGES, False, DataSourceUpdateMode.OnPropertyChanged)
+        ii_behind_charges.DataBindings.Add("Value", settings, LightTableSettings.PI_LIGHTTABLERINGSBEHIND_FOR_CHARGES, False, DataSourceUpdateMode.OnPropertyChanged)
+        ls_ahead.DataBindings.Add("SelectedLineStyle", settings, LightTableSettings.PI_LIGHTTABLERINGSAHEADLINESTYLE, False, DataSourceUpdateMode.OnPropertyChanged)
+        ls_behind.DataBindings.Add("SelectedLineStyle", settings, LightTableSettings.PI_LIGHTTABLERINGSBEHINDLINESTYLE, False, DataSourceUpdateMode.OnPropertyChanged)
+        ls_ahead_charges.DataBindings.Add("SelectedLineStyle", settings, LightTableSettings.PI_LIGHTTABLERINGSAHEAD_CHARGES_LINESTYLE, False, DataSourceUpdateMode.OnPropertyChanged)
+        ls_behind_charges.DataBindings.Add("SelectedLineStyle", settings, LightTableSettings.PI_LIGHTTABLERINGSBEHIND_CHARGES_LINESTYLE, False, DataSourceUpdateMode.OnPropertyChanged)
+        sw_show_holes.DataBindings.Add("Value", settings, LightTableSettings.PI_SHOWLIGHTTABLEHOLES, False, DataSourceUpdateMode.OnPropertyChanged)
+        RegisterScenarioChangeEvents()
+        UpdateRingLabels()
+    End Sub
+
+    ''' <summary>
     ''' Subscribes along the chain project, then scenario, then ring set, so that a new selected
     ''' ring refreshes the labels. Any change to the light table theme also refreshes them.
     ''' </summary>

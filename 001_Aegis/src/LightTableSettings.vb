@@ -202,6 +202,8 @@ Public Class LightTableSettings
             If lVersion >= 1 Then
                 mShowLightTableHoles = .ReadBoolean
                 mLightTableRingsAhead = .ReadInt32()
+                ' A new style, as for the rings behind: a settings object made by New() has none.
+                mLightTableRingsAheadLineStyle = New LineStyle2()
                 mLightTableRingsAheadLineStyle.Color = FromRGB(.ReadColor())
                 mLightTableRingsAheadLineStyle.Thickness = .ReadSingle()
                 mLightTableRingsAheadLineStyle.DashStyle = CType(.ReadInt32(), System.Drawing.Drawing2D.DashStyle)

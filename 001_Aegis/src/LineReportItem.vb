@@ -31,6 +31,20 @@ Public Class LineReportItem
     Private _currentVersion As Integer
 #End Region
 
+    ''' <summary>A black line of width 1 with no points yet and no arrows, and the properties the editor shows.</summary>
+    Public Sub New()
+        _lineStyle = New LineStyleOptions() With {.Color = Color.Black, .Thickness = 1, .DashStyle = DashStyle.Solid}
+        _points = New Collections.ObjectModel.ObservableCollection(Of PointF)
+        _propertySettingsList = New List(Of PropertySettings)
+        buildPropertySettingsList()
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
 #Region "Public Fields"
 
     Public Const PI_LOCKED As String = "Locked"
@@ -211,7 +225,7 @@ Public Class LineReportItem
     ''' Rather than have the Report code do this it seems more appropriate 
     ''' for the items themselves to announce their property change.
     ''' </summary>
-    Protected Overridable Sub OnPropertyChanged(propertyName As [String])
+    Protected Overridable Sub OnPropertyChanged(propertyName As String)
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyName))
     End Sub
 

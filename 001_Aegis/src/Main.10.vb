@@ -182,17 +182,17 @@ Partial Public Class Main
             If myu?.License?.CurrentDesignerLicense IsNot Nothing Then
 
                 ' Am I viewing the block model?
-                SetBlockModelEnabled(myu.License.CurrentDesignerLicense.BlockModelView)
+                ApplyBlockModelRibbonVisibility(myu.License.CurrentDesignerLicense.BlockModelView)
             End If
 
             If myu?.License?.CurrentAnalyzerLicense IsNot Nothing Then
 
-                SetScenarioComparisons(myu.License.CurrentAnalyzerLicense.Comparisons)
+                mys_Comparisons(myu.License.CurrentAnalyzerLicense.Comparisons)
             End If
 
             If myu?.License?.CurrentAnalyzerLicense IsNot Nothing Then
 
-                SetAdvancedIsoSurfaces(myu.License.CurrentAnalyzerLicense.AdvancedIsosurface)
+                ApplyIsosurfaceActiveButtonVisiblePreference(myu.License.CurrentAnalyzerLicense.AdvancedIsosurface)
             End If
         End If
 

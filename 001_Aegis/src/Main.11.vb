@@ -105,7 +105,7 @@ Partial Public Class Main
 
         ' Exit maps to Abort, Exit Later to No and Cancel to Cancel. Only these three results are
         ' handled below.
-        Dim exitAction = Function() New CustomActionResult(ButtonPressed.Abort)
+        Dim exitAction = Function() New CustomActionResult(ButtonPressed.Close)
         Dim cancelAction = Function() New CustomActionResult(ButtonPressed.Cancel)
         Dim exitLaterAction = Function() New CustomActionResult(ButtonPressed.No)
 
@@ -119,17 +119,17 @@ Partial Public Class Main
         Dim msb As CustomActionResult = CustomMessageBox.Show(Me, title, text1, MessageType.Warning, list1, cancelAction, Nothing, list1(0), True, FormStartPosition.CenterParent)
 
         Select Case msb.Result
-            Case ButtonPressed.No, ButtonPressed.Abort
+            Case ButtonPressed.No, ButtonPressed.Close
                 Logger.Debug("MsBoxResults.No")
                 ' Exit and Exit Later both clear ReadOnlyModeOnStartup, so the next start runs
                 ' licensed. The null-conditional skips this when there is no manager or no
                 ' settings.
-                If licenseManager?.LicenseSettings IsNot Nothing Then
-                    licenseManager.LicenseSettings.ReadOnlyModeOnStartup = False
+                If myu?.LicenseSettings IsNot Nothing Then
+                    myu.LicenseSettings.ReadOnlyModeOnStartup = False
                 End If
                 ' Only Exit closes the main form now. Exit Later keeps the current session in
                 ' read-only mode until restart.
-                If msb.Result = ButtonPressed.Abort Then
+                If msb.Result = ButtonPressed.Close Then
                     Logger.Debug("Application.Exit-ing")
                     Me.Close()
                 End If
@@ -159,7 +159,7 @@ Partial Public Class Main
         Logger.Debug("Connection diagnosis form closed")
         ' Pairs with the AddHandler in ShowConnectionDiagnosisForm. Each call there creates a new
         ' form and subscribes once, so each form is detached here when it closes.
-        RemoveHandler connectionDiagnosisForm.FormClosed, AddressOf AegisLicensingManager_FormClosed
+        RemoveHandler _connectionDiagnosisForm.FormClosed, AddressOf AegisLicensingManager_FormClosed
         Me.Invoke(New MethodInvoker(AddressOf OnMyConnectionDiagnosisFormClosed))
     End Sub
 
@@ -195,13 +195,13 @@ Partial Public Class Main
 
     Private Sub ShowConnectionDiagnosisForm()
         Logger.Debug("Creating new connection diagnosis form")
-        connectionDiagnosisForm = New AegisLicensingConnectionDiagnosisForm(licenseManager)
-        AddHandler connectionDiagnosisForm.FormClosed, AddressOf AegisLicensingManager_FormClosed
+        _connectionDiagnosisForm = New AegisLicensingConnectionDiagnosisForm(myu)
+        AddHandler _connectionDiagnosisForm.FormClosed, AddressOf AegisLicensingManager_FormClosed
         ' The owner is whichever form is active, so the dialog sits above another open dialog
         ' rather than behind it. It falls back to this form when no form is active. ShowDialog
         ' blocks, and FormClosed fires before it returns, so the closed handler has already run
         ' when "Done" is logged.
-        connectionDiagnosisForm.ShowDialog(If(Form.ActiveForm IsNot Nothing, Form.ActiveForm, Me))
+        _connectionDiagnosisForm.ShowDialog(If(Form.ActiveForm IsNot Nothing, Form.ActiveForm, Me))
         Logger.Debug("Done")
     End Sub
 
@@ -214,7 +214,7 @@ Partial Public Class Main
         End If
 
         Logger.Debug("Is this using licensing?")
-        Logger.Debug("Properties.Settings.UseLicensing", licenseManager?.License)
+        Logger.Debug("Properties.Settings.UseLicensing", myu?.License)
         Me.Invoke(New MethodInvoker(AddressOf OnGlobalUsingPropertyChanged))
         Logger.Debug("exit")
     End Sub
@@ -229,20 +229,20 @@ Partial Public Class Main
     End Sub
 
     Private Sub btn_aegis_license_settings_Click(sender As Object, e As EventArgs) Handles btn_aegis_license_settings.Click
-        Dim settingsForm As New AegisLicensingSettingsForm(licenseManager.LicenseSettings)
+        Dim settingsForm As New AegisLicensingSettingsForm(myu.LicenseSettings)
         settingsForm.ShowDialog(Me)
     End Sub
 
     Private Sub StartGlobalTimer()
         ' The timer and its Tick handler are created only once. Later calls just restart it, so
         ' the handler is never attached twice.
-        If mGlobalTimer Is Nothing Then
-            mGlobalTimer = New System.Windows.Forms.Timer()
+        If _timer Is Nothing Then
+            _timer = New System.Windows.Forms.Timer()
             ' The interval is in milliseconds: 10000 gives one tick every 10 seconds.
-            mGlobalTimer.Interval = 10000
-            AddHandler mGlobalTimer.Tick, AddressOf mGlobalTimer_Tick
+            _timer.Interval = 10000
+            AddHandler _timer.Tick, AddressOf mGlobalTimer_Tick
         End If
-        mGlobalTimer.Start()
+        _timer.Start()
     End Sub
 
     Private Sub mGlobalTimer_Tick(sender As Object, e As EventArgs)
@@ -260,7 +260,7 @@ Partial Public Class Main
 
         ' Retry is the first button and the default. Close stops retrying and closes the main
         ' form. Any other result falls through to another claim attempt.
-        If CustomMessageBox.Show(Me, text1, msg, MessageType.Information, buttons1, CustomMessageBox.CloseFunction(), Nothing, buttons1(0), True, FormStartPosition.CenterParent).Result = ButtonPressed.Close Then
+        If CustomMessageBox.Show(Me, text1, msg, MessageType.Info, buttons1, CustomMessageBox.CloseFunction(), Nothing, buttons1(0), True, FormStartPosition.CenterParent).Result = ButtonPressed.Close Then
             genRetry = False
             Me.Close()
             Return

@@ -403,7 +403,7 @@ Partial Public Class Main
 
 
         Logger.Debug("mys_SetAdvancedIsosurfaces with  param_io_enabled as {param_io_enabled}", param_io_enabled)
-        m_ApplyAdvancedIsosurfaces(param_io_enabled)
+        ApplyIsosurfaceActiveButtonVisiblePreference(param_io_enabled)
 
 
     End Sub

@@ -29,10 +29,10 @@ Partial Public Class Main
 #Region " Private Methods "
 
     Private Sub CloseActiveWindow()
-        If ApplicationState.ActiveWindow IsNot Nothing Then
-            ApplicationState.ActiveWindow.Close()
+        If _child IsNot Nothing Then
+            _child.Close()
             ' Clearing the reference after Close makes a second call a no-op.
-            ApplicationState.ActiveWindow = Nothing
+            _child = Nothing
         End If
     End Sub
 
@@ -76,7 +76,7 @@ Partial Public Class Main
         Logger.Debug("", visible)
         ' When evaluation is unavailable, the chunk is hidden regardless of the requested
         ' visibility.
-        If ApplicationState.IsBlockModelEvaluationAvailable() Then
+        If myu.License?.CurrentDesignerLicense IsNot Nothing AndAlso myu.License.CurrentDesignerLicense.BlockModelView Then
             If visible Then
                 Logger.Debug("")
             End If
@@ -222,7 +222,7 @@ Partial Public Class Main
                 Me.myEditState = value
                 ' The UI is updated before the event is raised, so listeners see controls that
                 ' already match the new state.
-                Me.UpdateForEditState()
+                Me.StatusUpdateTick()
                 RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("EditState"))
             End If
         End Set
@@ -268,8 +268,8 @@ Partial Public Class Main
 
                 ' Edit state and map are refreshed before the event, so listeners see the updated
                 ' views.
-                Me.UpdateForEditState()
-                Me.MapForSelectedRing(Me.mySelectedRing)
+                Me.StatusUpdateTick()
+                Me.UpdateEnabledStatesRingButtons(Me.mySelectedRing)
 
                 RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("SelectedRing"))
             End If
@@ -330,7 +330,7 @@ Partial Public Class Main
                 If Me.mySelectedRingSet Is Nothing Then Me.ringSetComboBox.SelectedItem = Nothing
                 ' UpdateRibbons below calls UpdateForSelectedRingSet again, after the ring combo
                 ' is rebuilt.
-                Me.UpdateForSelectedRingSet(Me.mySelectedRingSet)
+                Me.SetRingSetToolsButtonState(Me.mySelectedRingSet)
 
                 UpdateRingCombo()
                 UpdateRibbons()
@@ -346,9 +346,9 @@ Partial Public Class Main
     ''' at the time of the call.
     ''' </summary>
     Private Sub UpdateRibbons()
-        Me.UpdateBlockModelRibbons()
-        Me.UpdateForSelectedRingSet(Me.mySelectedRingSet)
-        Me.MapForSelectedRing(Me.mySelectedRing)
+        Me._UpdateSlotPatternActivation()
+        Me.SetRingSetToolsButtonState(Me.mySelectedRingSet)
+        Me.UpdateEnabledStatesRingButtons(Me.mySelectedRing)
         UpdateLockRibbonButton(Me.mySelectedRingSet)
         UpdateSurveyButtons(Me.mySelectedRingSet)
     End Sub
@@ -430,12 +430,12 @@ Partial Public Class Main
             Return Me.component_slotPattern
         End Get
         Set(value As UUBase.Common.Core.SlotPattern)
-            ' Reference comparison: only a different SlotPattern object refreshes the block model
-            ' ribbons and raises PropertyChanged.
+            ' Reference comparison: only a different SlotPattern object refreshes the slot pattern
+            ' buttons and raises PropertyChanged.
             If Not Me.component_slotPattern Is value Then
                 Me.component_slotPattern = value
 
-                UpdateBlockModelRibbons()
+                _UpdateSlotPatternActivation()
 
                 RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("SlotPattern"))
             End If

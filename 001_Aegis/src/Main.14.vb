@@ -220,7 +220,7 @@ Partial Public Class Main
             ' written still keeps its value, but skips the slider write and PropertyChanged.
             If _blockModelOpacitySliderChanging Then Return
             _blockModelOpacitySliderChanging = True
-            blockModelOpacitySlider.Value = rSystem.Math.Max(0, rSystem.Math.Min(255, CInt(_blockModelFillOpacity * 127.5 + 1 - rSystem.Math.Sqrt(1 - _blockModelLineOpacity) * 127.5)))
+            blockModelOpacitySlider.Value = System.Math.Max(0, System.Math.Min(255, CInt(_blockModelFillOpacity * 127.5 + 1 - System.Math.Sqrt(1 - _blockModelLineOpacity) * 127.5)))
             _blockModelOpacitySliderChanging = False
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("BlockModelFillOpacity"))
         End Set
@@ -236,7 +236,7 @@ Partial Public Class Main
             ' Same re-entrancy guard as the fill setter. Both setters share isUpdatingOpacity.
             If _blockModelOpacitySliderChanging Then Return
             _blockModelOpacitySliderChanging = True
-            blockModelOpacitySlider.Value = rSystem.Math.Max(0, rSystem.Math.Min(255, CInt(_blockModelFillOpacity * 127.5 + 1 - rSystem.Math.Sqrt(1 - _blockModelLineOpacity) * 127.5)))
+            blockModelOpacitySlider.Value = System.Math.Max(0, System.Math.Min(255, CInt(_blockModelFillOpacity * 127.5 + 1 - System.Math.Sqrt(1 - _blockModelLineOpacity) * 127.5)))
             _blockModelOpacitySliderChanging = False
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("BlockModelLineOpacity"))
         End Set
@@ -370,12 +370,15 @@ Partial Public Class Main
     ''' <summary>
     ''' The debugger steps over this method.
     ''' </summary>
+    ''' <summary>The power broadcast message Windows sends before the computer sleeps and after it wakes.</summary>
+    Private Const WM_POWERBROADCAST As Integer = &H218
+
     <DebuggerNonUserCode()>
     Protected Overrides Sub WndProc(ByRef m As Message)
         ' Every power broadcast message calls OnSleep, whatever its parameters. The base handler
         ' still runs afterwards.
         If m.Msg = WM_POWERBROADCAST Then
-            OnSleep()
+            RefreshLicense()
         End If
         MyBase.WndProc(m)
     End Sub

@@ -33,7 +33,7 @@ Partial Public Class Main
         If e.KeyCode = Keys.Escape Then
             ' Cancels the active interaction state, skipping the call when the null state is
             ' already current.
-            If Me.StateManager.State IsNot NullState.getInstance Then
+            If Me.StateManager.CurrentState IsNot NullState.getInstance Then
                 Me.StateManager.ChangeState(Nothing)
             End If
 
@@ -147,7 +147,7 @@ Partial Public Class Main
     Private Sub CadViewport_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CadViewport.MouseUp
         ' A right-click in the viewport cancels the active state, like Escape.
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            If Me.StateManager.State IsNot NullState.getInstance Then
+            If Me.StateManager.CurrentState IsNot NullState.getInstance Then
                 Me.StateManager.ChangeState(Nothing)
             End If
         End If

@@ -34,16 +34,7 @@ Partial Public Class Main
 
   '********************************DOCKABLE WINDOWS VARIABLES****************************************
 
-  Private resultsContainerDockableWindow As DockContainerItem
-  Private ScenarioResultsDockableWindow As DockContainerItem
-  Private OperationsDockableWindow As DockContainerItem
-  Private EventsDockableWindow As DockContainerItem
-  Private MovingRockDockableWindow As DockContainerItem
-  Private FallenRockDockableWindow As DockContainerItem
-  Private PillarArrayDockableWindow As DockContainerItem
-  Private DiagnosticsDockableWindow As DockContainerItem
   Private ProjectHeaders As BindingList(Of ProjectHeader)
-  Private ChildForm As ChildFormSuperClass
 
   ''' <summary>
   ''' Every preset starts by closing all dock containers, so it replaces the current layout instead
@@ -55,44 +46,44 @@ Partial Public Class Main
       Case DisplayConfigurations.View1
         DotNetBarManager1.CloseAllDockContainerItems()
         DotNetBarManager1.OpenDockContainerDockSite(ProjectDockableWindow, eDockSide.Left, New Size(GetProjectWindowWidth(), 0))
-        DotNetBarManager1.OpenDockContainerDockSite(resultsContainerDockableWindow, eDockSide.Document, New Size())
+        DotNetBarManager1.OpenDockContainerDockSite(mxn, eDockSide.Document, New Size())
       Case DisplayConfigurations.View2
         DotNetBarManager1.CloseAllDockContainerItems()
         DotNetBarManager1.OpenDockContainerDockSite(ProjectDockableWindow, eDockSide.Left, New Size(GetProjectWindowWidth(), 0))
-        DotNetBarManager1.OpenDockContainerDockSite(resultsContainerDockableWindow, eDockSide.Document, New Size())
-        DotNetBarManager1.OpenDockContainerBeside(EventsDockableWindow, resultsContainerDockableWindow, eDockSide.Right, 0)
-        DotNetBarManager1.OpenDockContainerBeside(OperationsDockableWindow, EventsDockableWindow, eDockSide.Right, 0)
-        DotNetBarManager1.OpenDockContainerBeside(ScenarioResultsDockableWindow, OperationsDockableWindow, eDockSide.Bottom, 0)
+        DotNetBarManager1.OpenDockContainerDockSite(mxn, eDockSide.Document, New Size())
+        DotNetBarManager1.OpenDockContainerBeside(mxq, mxn, eDockSide.Right, 0)
+        DotNetBarManager1.OpenDockContainerBeside(mxr, mxq, eDockSide.Right, 0)
+        DotNetBarManager1.OpenDockContainerBeside(mxt, mxr, eDockSide.Bottom, 0)
       Case DisplayConfigurations.View3
         DotNetBarManager1.CloseAllDockContainerItems()
         DotNetBarManager1.OpenDockContainerDockSite(ProjectDockableWindow, eDockSide.Left, New Size(GetProjectWindowWidth(), 0))
-        DotNetBarManager1.OpenDockContainerBeside(FallenRockDockableWindow, ProjectDockableWindow, eDockSide.Bottom, 0)
-        DotNetBarManager1.OpenDockContainerDockSite(resultsContainerDockableWindow, eDockSide.Document, New Size())
-        DotNetBarManager1.OpenDockContainerBeside(EventsDockableWindow, resultsContainerDockableWindow, eDockSide.Right, 0)
-        DotNetBarManager1.OpenDockContainerBeside(OperationsDockableWindow, EventsDockableWindow, eDockSide.Right, 0)
-        DotNetBarManager1.OpenDockContainerBeside(ScenarioResultsDockableWindow, OperationsDockableWindow, eDockSide.Bottom, 0)
-        DotNetBarManager1.OpenDockContainerBeside(MovingRockDockableWindow, resultsContainerDockableWindow, eDockSide.Bottom, 50)
+        DotNetBarManager1.OpenDockContainerBeside(mxu, ProjectDockableWindow, eDockSide.Bottom, 0)
+        DotNetBarManager1.OpenDockContainerDockSite(mxn, eDockSide.Document, New Size())
+        DotNetBarManager1.OpenDockContainerBeside(mxq, mxn, eDockSide.Right, 0)
+        DotNetBarManager1.OpenDockContainerBeside(mxr, mxq, eDockSide.Right, 0)
+        DotNetBarManager1.OpenDockContainerBeside(mxt, mxr, eDockSide.Bottom, 0)
+        DotNetBarManager1.OpenDockContainerBeside(mxs, mxn, eDockSide.Bottom, 50)
       Case DisplayConfigurations.View4
         DotNetBarManager1.CloseAllDockContainerItems()
         DotNetBarManager1.OpenDockContainerDockSite(ProjectDockableWindow, eDockSide.Left, New Size(GetProjectWindowWidth(), 0))
-        DotNetBarManager1.OpenDockContainerDockSite(resultsContainerDockableWindow, eDockSide.Document, New Size())
-        DotNetBarManager1.OpenDockContainerDockSite(MovingRockDockableWindow, eDockSide.Bottom, New Size(0, 300))
-        DotNetBarManager1.OpenDockContainerBeside(DiagnosticsDockableWindow, MovingRockDockableWindow, eDockSide.Right, 0)
-        DotNetBarManager1.OpenDockContainerBeside(PillarArrayDockableWindow, MovingRockDockableWindow, eDockSide.Right, 0)
-        DotNetBarManager1.OpenDockContainerBeside(FallenRockDockableWindow, ProjectDockableWindow, eDockSide.Bottom, 0)
-        DotNetBarManager1.OpenDockContainerBeside(EventsDockableWindow, resultsContainerDockableWindow, eDockSide.Right, 0)
-        DotNetBarManager1.OpenDockContainerBeside(OperationsDockableWindow, EventsDockableWindow, eDockSide.Right, 0)
-        DotNetBarManager1.OpenDockContainerBeside(ScenarioResultsDockableWindow, OperationsDockableWindow, eDockSide.Bottom, 0)
+        DotNetBarManager1.OpenDockContainerDockSite(mxn, eDockSide.Document, New Size())
+        DotNetBarManager1.OpenDockContainerDockSite(mxs, eDockSide.Bottom, New Size(0, 300))
+        DotNetBarManager1.OpenDockContainerBeside(mxp, mxs, eDockSide.Right, 0)
+        DotNetBarManager1.OpenDockContainerBeside(mxo, mxs, eDockSide.Right, 0)
+        DotNetBarManager1.OpenDockContainerBeside(mxu, ProjectDockableWindow, eDockSide.Bottom, 0)
+        DotNetBarManager1.OpenDockContainerBeside(mxq, mxn, eDockSide.Right, 0)
+        DotNetBarManager1.OpenDockContainerBeside(mxr, mxq, eDockSide.Right, 0)
+        DotNetBarManager1.OpenDockContainerBeside(mxt, mxr, eDockSide.Bottom, 0)
       ' This preset uses Events as the document area in place of the results container.
       Case DisplayConfigurations.View5
         DotNetBarManager1.CloseAllDockContainerItems()
         DotNetBarManager1.OpenDockContainerDockSite(ProjectDockableWindow, eDockSide.Left, New Size(GetProjectWindowWidth(), 0))
-        DotNetBarManager1.OpenDockContainerDockSite(EventsDockableWindow, eDockSide.Document, New Size())
-        DotNetBarManager1.OpenDockContainerBeside(MovingRockDockableWindow, EventsDockableWindow, eDockSide.Bottom, 0)
-        DotNetBarManager1.OpenDockContainerBeside(DiagnosticsDockableWindow, MovingRockDockableWindow, eDockSide.Right, 0)
-        DotNetBarManager1.OpenDockContainerBeside(PillarArrayDockableWindow, MovingRockDockableWindow, eDockSide.Right, 0)
-        DotNetBarManager1.OpenDockContainerBeside(OperationsDockableWindow, EventsDockableWindow, eDockSide.Right, 0)
-        DotNetBarManager1.OpenDockContainerBeside(ScenarioResultsDockableWindow, OperationsDockableWindow, eDockSide.Bottom, 0)
+        DotNetBarManager1.OpenDockContainerDockSite(mxq, eDockSide.Document, New Size())
+        DotNetBarManager1.OpenDockContainerBeside(mxs, mxq, eDockSide.Bottom, 0)
+        DotNetBarManager1.OpenDockContainerBeside(mxp, mxs, eDockSide.Right, 0)
+        DotNetBarManager1.OpenDockContainerBeside(mxo, mxs, eDockSide.Right, 0)
+        DotNetBarManager1.OpenDockContainerBeside(mxr, mxq, eDockSide.Right, 0)
+        DotNetBarManager1.OpenDockContainerBeside(mxt, mxr, eDockSide.Bottom, 0)
     End Select
   End Sub
 
@@ -130,15 +121,15 @@ Partial Public Class Main
 
   Private Sub CenteredFormClosed(sender As System.Object, e As System.EventArgs)
     ' The form may already be gone when this runs, so a missing or disposed child form is skipped.
-    If ChildForm Is Nothing Then
+    If _child Is Nothing Then
       Return
     End If
 
-    If ChildForm.IsDisposed Then
+    If _child.IsDisposed Then
       Return
     End If
 
-    ChildForm.Center()
+    _child.Center()
   End Sub
 
   Private Sub SaveProjectAs()
@@ -153,7 +144,7 @@ Partial Public Class Main
     Try
       If Not String.IsNullOrEmpty(_GlobalSettings.ActiveProject.Header.Location) Then
         If Not forceSaveAs Then
-          _GlobalSettings.ActiveProject.Save(calmeZo.Aegis.Base.Version.Current)
+          _GlobalSettings.ActiveProject.Save(calmeZo.Aegis.Base.Version.MostRecent)
 
           Return ButtonPressed.OK
         End If
@@ -164,7 +155,7 @@ Partial Public Class Main
         Return ButtonPressed.No
       End If
 
-      _GlobalSettings.ActiveProject.saveAs(FileName, calmeZo.Aegis.Base.Version.Current)
+      _GlobalSettings.ActiveProject.saveAs(FileName, calmeZo.Aegis.Base.Version.MostRecent)
     Catch ex As UnauthorizedAccessException
       ' A permission failure, whether saving in place or to a new file, is turned into a prompt
       ' offering Save As. The caller gets that prompt's result instead of the exception.
@@ -184,7 +175,7 @@ Partial Public Class Main
     ' reports Custom only when a path was chosen, so the save below never runs with an empty path.
     Dim saveAsAction = Function() As CustomActionResult
                          saveAsPath = ProjectFileDialogs.PromptUserToSaveProject(Me, _GlobalSettings.ActiveProject)
-                         Return New CustomActionResult With {.Result = If(String.IsNullOrEmpty(saveAsPath), ButtonPressed.Cancel, ButtonPressed.Custom)}
+                         Return New CustomActionResult With {.Result = If(String.IsNullOrEmpty(saveAsPath), ButtonPressed.Cancel, ButtonPressed.SaveAs)}
                        End Function
 
     Dim action = CustomMessageBox.ShowCustomButtonAndOpenFileLocationAndCancel(
@@ -193,8 +184,8 @@ Partial Public Class Main
 
     ' Any other result, such as Cancel, leaves the project unsaved and is returned to the caller
     ' as it is.
-    If action.Result = ButtonPressed.Custom Then
-      _GlobalSettings.ActiveProject.saveAs(saveAsPath, calmeZo.Aegis.Base.Version.Current)
+    If action.Result = ButtonPressed.SaveAs Then
+      _GlobalSettings.ActiveProject.saveAs(saveAsPath, calmeZo.Aegis.Base.Version.MostRecent)
     End If
 
     Return action.Result
@@ -276,7 +267,7 @@ Partial Public Class Main
   Private Sub openProjectMainMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles openProjectMainMenuItem.Click, Shourtcut1.Click
     If _GlobalSettings IsNot Nothing AndAlso Not _GlobalSettings.ReadOnlyMode Then
       ' Cancel in the save prompt aborts the open. Read-only mode skips the prompt entirely.
-      If ProjectSave(My.Resources.UI_Strings.str_Open_Existing_Project_Save_Current, My.Resources.UI_Strings.str_Do_you_wish_to_save_the_changes_made_to) = Windows.Forms.DialogResult.Cancel Then
+      If HandlePendingChangesOnProjectExit(My.Resources.UI_Strings.str_Open_Existing_Project_Save_Current, My.Resources.UI_Strings.str_Do_you_wish_to_save_the_changes_made_to) = Windows.Forms.DialogResult.Cancel Then
         Exit Sub
       End If
     End If
@@ -301,7 +292,7 @@ Partial Public Class Main
       If File.Exists(FileName) Then
 
         _GlobalSettings.ActiveProject = Project.LoadFromFile(FileName, Me, _GlobalSettings)
-        setOpenWindowsStatusAfterSuccessfullProjectLoad()
+        ApplyDefaultDockManagerLayout()
 
         ' The freshly loaded header goes to the top of the recent list first. The loop below then
         ' removes older entries with the same Id and Location, so each project appears once, with
@@ -338,7 +329,7 @@ Partial Public Class Main
   Private Sub newProjectMainMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles newProjectMainMenuItem.Click
     If _GlobalSettings IsNot Nothing AndAlso
            Not _GlobalSettings.ReadOnlyMode Then
-      If ProjectSave(My.Resources.UI_Strings.str_New_Project_Save_Changes, My.Resources.UI_Strings.str_Do_you_wish_to_save_the_changes_made_to) = Windows.Forms.DialogResult.Cancel Then
+      If HandlePendingChangesOnProjectExit(My.Resources.UI_Strings.str_New_Project_Save_Changes, My.Resources.UI_Strings.str_Do_you_wish_to_save_the_changes_made_to) = Windows.Forms.DialogResult.Cancel Then
         Exit Sub
       End If
     End If
@@ -374,7 +365,7 @@ Partial Public Class Main
 
     If Not _GlobalSettings Is Nothing AndAlso
            Not _GlobalSettings.ReadOnlyMode Then
-      closeHasOccoured = (ProjectSave(My.Resources.UI_Strings.str_Close_Project_Save_Changes, My.Resources.UI_Strings.str_Do_you_wish_to_save_the_changes_made_to) <> Windows.Forms.DialogResult.Cancel)
+      closeHasOccoured = (HandlePendingChangesOnProjectExit(My.Resources.UI_Strings.str_Close_Project_Save_Changes, My.Resources.UI_Strings.str_Do_you_wish_to_save_the_changes_made_to) <> Windows.Forms.DialogResult.Cancel)
     End If
 
     If closeHasOccoured Then
@@ -392,7 +383,7 @@ Partial Public Class Main
 
       CadViewport.Invalidate()
       Ribbon1.SelectedRibbonTabItem = WireframesRibbonTabItem
-      LoadDefaultWindowLayout(True, True)
+      ApplyDefaultDockManagerLayout()
     End If
   End Sub
 
@@ -407,7 +398,18 @@ Partial Public Class Main
   End Sub
 
   Private Sub btnApplicationExit_Click(sender As System.Object, e As System.EventArgs) Handles btnApplicationExit.Click
-    Me.Close()
+    RequestExit(sender, e)
+  End Sub
+
+  ''' <summary>Width the project window opens with on the left: the width it had.</summary>
+  Private Function GetProjectWindowWidth() As Integer
+    Return Bar1.Width
+  End Function
+
+  ''' <summary>Once the new project's properties are closed, the views and the automatic-behaviour menu follow the project.</summary>
+  Private Sub ProjectFormClosed(sender As Object, e As FormClosedEventArgs)
+    UpdateAutomaticMenu()
+    CadViewport.Invalidate()
   End Sub
 
   Private Sub btnApplicationPreferences_Click(sender As Object, e As EventArgs) Handles btnApplicationPreferences.Click

@@ -37,7 +37,7 @@ Partial Public Class Main
 
         ' The active form is cleared before the extrusion form is created, and the same state
         ' manager is handed to that form.
-        StateManager.SetActiveForm(Nothing)
+        StateManager.ChangeState(Nothing)
         ShowChildForm(New ExtrudeStopeAlongReferenceLine2(myu, CadViewport, StateManager))
     End Sub
 
@@ -57,7 +57,7 @@ Partial Public Class Main
     Private Sub Mine_DatabaseButton_Click(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles MineDatabaseButton.Click
         Dim ore As DBAdmin.MainForm
         ore = New DBAdmin.MainForm(myu, myu.ActiveRepository, DBAdmin.MainForm.GridToDisplay.Mine, myu.ActiveProject.Mine)
-        AddHandler ore.FormClosed, AddressOf Me.MineForm_FormClosed
+        AddHandler ore.FormClosed, AddressOf Me.HANGING_wall_rock_Populate3
         ShowChildForm(ore)
     End Sub
 
@@ -66,7 +66,7 @@ Partial Public Class Main
         ' The Rock grid also serves host rock; ore and host rock are told apart by the preselected
         ' object and the close handler.
         ore = New DBAdmin.MainForm(myu, myu.ActiveRepository, DBAdmin.MainForm.GridToDisplay.Rock, myu.ActiveProject.Ore)
-        AddHandler ore.FormClosed, AddressOf Me.OreForm_FormClosed
+        AddHandler ore.FormClosed, AddressOf Me.HANGING_wall_rock_Populate3
         ShowChildForm(ore)
     End Sub
 
@@ -75,7 +75,7 @@ Partial Public Class Main
         ' Same Rock grid as ore, preselected with the host rock and closed through its own
         ' handler.
         Rock = New DBAdmin.MainForm(myu, myu.ActiveRepository, DBAdmin.MainForm.GridToDisplay.Rock, myu.ActiveProject.HostRock)
-        AddHandler Rock.FormClosed, AddressOf Me.HostRockForm_FormClosed
+        AddHandler Rock.FormClosed, AddressOf Me.HANGING_wall_rock_Populate3
         ShowChildForm(Rock)
     End Sub
 
@@ -88,7 +88,7 @@ Partial Public Class Main
             oExpl = myu.ActiveProject.LoadingParameters.Explosive
         End If
         ore = New DBAdmin.MainForm(myu, myu.ActiveRepository, DBAdmin.MainForm.GridToDisplay.Explosive, oExpl)
-        AddHandler ore.FormClosed, AddressOf Me.ExplosiveForm_FormClosed
+        AddHandler ore.FormClosed, AddressOf Me.HANGING_wall_rock_Populate3
         ShowChildForm(ore)
     End Sub
 
@@ -96,7 +96,7 @@ Partial Public Class Main
         Dim Supplier As DBAdmin.MainForm
         'Should open form with no details ? 
         Supplier = New DBAdmin.MainForm(myu, myu.ActiveRepository, DBAdmin.MainForm.GridToDisplay.Supplier, Nothing)
-        AddHandler Supplier.FormClosed, AddressOf Me.SupplierForm_FormClosed
+        AddHandler Supplier.FormClosed, AddressOf Me.HANGING_wall_rock_Populate3
         ShowChildForm(Supplier)
     End Sub
 
@@ -109,7 +109,7 @@ Partial Public Class Main
             Primer = myu.ActiveProject.PrimingParameters.Primer
         End If
         Primertype = New DBAdmin.MainForm(myu, myu.ActiveRepository, DBAdmin.MainForm.GridToDisplay.primer, Primer)
-        AddHandler Primertype.FormClosed, AddressOf Me.PrimerForm_FormClosed
+        AddHandler Primertype.FormClosed, AddressOf Me.HANGING_wall_rock_Populate3
         ShowChildForm(Primertype)
     End Sub
 
@@ -124,7 +124,7 @@ Partial Public Class Main
             End If
         End If
         DetonatorType = New DBAdmin.MainForm(myu, myu.ActiveRepository, DBAdmin.MainForm.GridToDisplay.detonator, Detonator)
-        AddHandler DetonatorType.FormClosed, AddressOf Me.DetonatorForm_FormClosed
+        AddHandler DetonatorType.FormClosed, AddressOf Me.HANGING_wall_rock_Populate3
         ShowChildForm(DetonatorType)
     End Sub
 
@@ -143,7 +143,7 @@ Partial Public Class Main
         End If
 
         DrillRigType = New DBAdmin.MainForm(myu, myu.ActiveRepository, DBAdmin.MainForm.GridToDisplay.drill_rig, Drill)
-        AddHandler DrillRigType.FormClosed, AddressOf Me.DrillRigForm_FormClosed
+        AddHandler DrillRigType.FormClosed, AddressOf Me.HANGING_wall_rock_Populate3
         ShowChildForm(DrillRigType)
     End Sub
 

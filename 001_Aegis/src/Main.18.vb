@@ -156,7 +156,7 @@ Partial Public Class Main
                         Dim surveyForm As New SurveyedHoles_PropertiesForm(_globalSettings)
                         surveyForm.ShowDialog(Me)
                     Case RingSetNode.IREDES_COMMAND
-                        DoIredes(aRingSet, Me, _globalSettings)
+                        Global.Actions.IREDESActions.ExportStopeToIREDESFile(aRingSet, Me, _globalSettings)
                     Case RingSetNode.EXPORT_HOLE_COLLARS_COMMAND
                         ExportHoleCollars(aRingSet)
                     Case RingSetNode.EXPORT_HOLE_TOES_COMMAND
@@ -164,7 +164,7 @@ Partial Public Class Main
                     Case RingSetNode.EXPORT_STOPE_COMMAND
                         ExportStopeData(aRingSet, aRingSet.ID)
                     Case RingSetNode.DATAMINE_COMMAND
-                        DoDatamine(aRingSet, aRingSet.ID)
+                        ExportHoles(aRingSet, aRingSet.ID)
                     Case RingSetNode.EXPORT_RING_POINTS_COMMAND
                         ExportRingPoints(aRingSet)
                     Case RingSetNode.EXPORT_RING_OUTLINE_COMMAND
@@ -225,14 +225,14 @@ Partial Public Class Main
                         ' After the hole lock state changes, all three navigators are refreshed so
                         ' the CAD view and both lists show the new state.
                         aRingSet.ManuallyUpdateHoleLocked(True)
-                        _cadNavigator.UpdateView()
-                        _ringNavigator.UpdateView()
-                        _holeNavigator.UpdateView()
+                        CadViewport.Invalidate()
+                        StopeLayoutControl_other.UpdateView()
+                        HoleLayoutControl.UpdateView()
                     Case RingSetNode.UNLOCKRINGSET_COMMAND
                         aRingSet.ManuallyUpdateHoleLocked(False)
-                        _cadNavigator.UpdateView()
-                        _ringNavigator.UpdateView()
-                        _holeNavigator.UpdateView()
+                        CadViewport.Invalidate()
+                        StopeLayoutControl_other.UpdateView()
+                        HoleLayoutControl.UpdateView()
                     Case RingSetNode.APPEND_RINGS_COMMAND
                         ShowChildForm(New CreateRingSet5(_globalSettings, CadViewport, aRingSet))
                     Case RingSetNode.EXPORT_RING_SET_BACKSIGHT_POINTS
@@ -345,7 +345,7 @@ Partial Public Class Main
                 Select Case e.Action
                     Case ProjectNode.SAVE_COMMAND
                         ' The project node menu allows the user to save the project
-                        DoSaveProjectToDatabase(False)
+                        SaveAs(False)
                     Case ProjectNode.REPORT_MANAGER_COMMAND
                         ShowChildForm(New ProjectReportsManager(_globalSettings))
                     Case ProjectNode.ADD_COMPARISON_COMMAND
@@ -479,7 +479,7 @@ Partial Public Class Main
                         End If
                     ' This case is matched against the constant declared on MeshProjectTreeNode.
                     Case ProjectTree.NodeClass.MeshProjectTreeNode.GROUP_MESHES_COMMAND
-                        Dim groupForm As New SelectMeshGroup(_globalSettings)
+                        Dim groupForm As New SelectItemGroup(meshes, _globalSettings.ActiveProject.CADMeshes.OfType(Of AegisMesh)())
                         groupForm.ShowDialog(Me)
                         For Each msh As AegisMesh In meshes
                             ' When no group was chosen, the loop exits before any mesh is changed.
@@ -535,13 +535,13 @@ Partial Public Class Main
                         _globalSettings.ActiveProject.ActiveScenario = DirectCast(e.Nodes(0), ScenarioNode).Scenario
                         ShowChildForm(New ScenarioProperties2(_globalSettings, _globalSettings.ActiveProject.ActiveScenario, True))
                     Case ScenarioNode.IREDES_COMMAND
-                        DoIredes(aScenario, Me, _globalSettings)
+                        Global.Actions.IREDESActions.ExportScenarioToIREDESFile(aScenario, Me, _globalSettings)
                     Case ScenarioNode.EXPORT_HOLE_COLLARS_COMMAND
                         ExportHoleCollars(aScenario)
                     Case ScenarioNode.EXPORT_HOLE_TOES_COMMAND
                         ExportHoleToes(aScenario)
                     Case ScenarioNode.DATAMINE_COMMAND
-                        DoDatamine(aScenario, aScenario.ID)
+                        ExportHoles(aScenario, aScenario.ID)
                     Case ScenarioNode.EXPORT_RING_POINTS_COMMAND
                         ExportRingPoints(aScenario)
                     Case ScenarioNode.EXPORT_RING_MARKERS_COMMAND
@@ -805,8 +805,8 @@ Partial Public Class Main
                 Next
                 If e.Action = BlastNode.ISOSURFACE_COMMAND Then
                     'Create an isosurface form with pre-loaded parameters.
-                    SetupIsoSurfaceParameters(blasts(0))
-                    ShowChildForm(New IsosurfaceForm(_globalSettings, blasts(0), CadViewport))
+                    Me.ActiveBlast = blasts(0)
+                    ShowChildForm(New IsosurfaceForm(_globalSettings, CadViewport, blasts(0)))
                 ElseIf e.Action = BlastNode.PROPERTIES_COMMAND Then
                     'Show properties for the selected blast.
                     Dim aNode = DirectCast(e.Nodes(0), BlastNode)
@@ -854,14 +854,14 @@ Partial Public Class Main
                     Case RingNode.PROPERTIES_COMMAND
                         ShowChildForm(New RingProperties3(_globalSettings, aRing, False))
                     Case RingNode.IREDES_COMMAND
-                        DoIredes(aRing, Me)
+                        Global.Actions.IREDESActions.ExportRingEntityToIREDESFile(aRing, Me)
                     Case RingNode.EXPORT_HOLE_COLLARS_COMMAND
                         ExportHoleCollars(aRing)
                     Case RingNode.EXPORT_HOLE_TOES_COMMAND
                         ExportHoleToes(aRing)
                     Case RingNode.DATAMINE_COMMAND
                         ' The Datamine export receives the ring set's ID, not an ID for the ring.
-                        DoDatamine(aRing, aRing.RingSet.ID)
+                        ExportHoles(aRing, aRing.RingSet.ID)
                     Case RingNode.EXPORT_CHARGE_POINTS
                         ExportChargePoints(aRing)
                     Case RingNode.EXPORT_RING_POINTS
@@ -906,18 +906,18 @@ Partial Public Class Main
                         ' Only the first ring changes here. The loop after the Select extends the
                         ' change to the rest of the selection.
                         aRing.ManuallyUpdateHoleLocked(True)
-                        _cadNavigator.UpdateView()
-                        _ringNavigator.UpdateView()
-                        _holeNavigator.UpdateView()
+                        CadViewport.Invalidate()
+                        StopeLayoutControl_other.UpdateView()
+                        HoleLayoutControl.UpdateView()
                     Case RingNode.UNLOCKRING_COMMAND
                         aRing.ManuallyUpdateHoleLocked(False)
 
                         'Make sure to force CadNavigator to update its entity locksets so there are no issues with triggering BulkOp onto ring.
-                        _cadNavigator.UpdateView()
+                        CadViewport.Invalidate()
 
                         'Need to force navigator to update UI to show ring children .IsDisplayed bool lock status in color.
-                        _ringNavigator.UpdateView()
-                        _holeNavigator.UpdateView()
+                        StopeLayoutControl_other.UpdateView()
+                        HoleLayoutControl.UpdateView()
 
                 End Select
 
@@ -949,9 +949,9 @@ Partial Public Class Main
             End If
 
             'Force Navigator to synch graphic states with dataset.
-            _cadNavigator.UpdateView()
-            _ringNavigator.UpdateView()
-            _holeNavigator.UpdateView()
+            CadViewport.Invalidate()
+            StopeLayoutControl_other.UpdateView()
+            HoleLayoutControl.UpdateView()
         End If
 
     End Sub

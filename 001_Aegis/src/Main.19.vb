@@ -45,7 +45,7 @@ Partial Public Class Main
                                     For Each blastRing In myu.ActiveProject.ActiveScenario.Blasts(ii).RingEntities
                                         ' A blast is deleted if any one of its rings belongs to
                                         ' the ring set being removed.
-                                        If blastRing.RingSet.Equals(myz) Then
+                                        If blastRing.RingSet.Equals(mySelectedRingSet) Then
                                             ' Yes delete this blast 
                                             myu.ActiveProject.ActiveScenario.DeleteBlast(myu.ActiveProject.ActiveScenario.Blasts(ii))
                                             ' Leaves this blast's ring loop straight after the
@@ -57,7 +57,7 @@ Partial Public Class Main
                                 Next
 
                                 ' 3. Now delete the ring set
-                                myu.ActiveProject.ActiveScenario.RingSets.Remove(myz)
+                                myu.ActiveProject.ActiveScenario.RingSets.Remove(mySelectedRingSet)
 
                             End If
 
@@ -70,7 +70,7 @@ Partial Public Class Main
                     Next
 
                     ' Remove the ringset
-                    myu.ActiveProject.ActiveScenario.RingSets.Remove(myz)
+                    myu.ActiveProject.ActiveScenario.RingSets.Remove(mySelectedRingSet)
 
                     myu.ActiveProject.IsDirty = True
 
@@ -232,10 +232,10 @@ Partial Public Class Main
 
         Dim selectedDrill As Aegis.DBAdmin.Drill.DrillRigReadOnlyView
 
-        If myz IsNot Nothing Then
+        If mySelectedRingSet IsNot Nothing Then
 
             Dim d As UUBase.Common.Core.DrillRig
-            d = myz.Drill
+            d = mySelectedRingSet.Drill
             selectedDrill = New Aegis.DBAdmin.Drill.DrillRigReadOnlyView(myu, d)
 
 
@@ -251,17 +251,17 @@ Partial Public Class Main
 
     Private Sub btnAddDrill_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_add_drill_to_database.Click
 
-        If Me.myz IsNot Nothing Then
-            DatabaseDialogHelpers(Of UUBase.Common.Core.DrillRig).AddItemToDatabase(myu.ActiveRepository.DrillRigs, myu, Me, myz.Drill)
+        If Me.mySelectedRingSet IsNot Nothing Then
+            DatabaseDialogHelpers(Of UUBase.Common.Core.DrillRig).AddItemToDatabase(myu.ActiveRepository.DrillRigs, myu, Me, mySelectedRingSet.Drill)
         End If
 
     End Sub
 
     Private Sub btn_rotation_convention_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_rotation_convention.Click
 
-        If myz IsNot Nothing Then
+        If mySelectedRingSet IsNot Nothing Then
 
-            Using dac As New ChangeDrillsAngularConvention(Me.myu, myz.Drill, ChangeDrillsAngularConvention.ConventionNotation.Rotation)
+            Using dac As New ChangeDrillsAngularConvention(Me.myu, mySelectedRingSet.Drill, ChangeDrillsAngularConvention.ConventionNotation.Rotation)
                 dac.ShowDialog(Me)
             End Using
 
@@ -271,9 +271,9 @@ Partial Public Class Main
 
     Private Sub btn_dump_convention_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_dump_convention.Click
 
-        If Me.myz IsNot Nothing Then
+        If Me.mySelectedRingSet IsNot Nothing Then
 
-            Using dac As New ChangeDrillsAngularConvention(Me.myu, myz.Drill, ChangeDrillsAngularConvention.ConventionNotation.Dump)
+            Using dac As New ChangeDrillsAngularConvention(Me.myu, mySelectedRingSet.Drill, ChangeDrillsAngularConvention.ConventionNotation.Dump)
                 dac.ShowDialog(Me)
             End Using
 
@@ -304,7 +304,7 @@ Partial Public Class Main
 
         If myu.ActiveProject.ActiveScenario.ActiveRingSet IsNot Nothing Then
 
-            Mi.CheckingMetadata(myu.ActiveProject.ActiveScenario.ActiveRingSet, Me, myu)
+            Global.Actions.IREDESActions.ExportStopeToIREDESFile(myu.ActiveProject.ActiveScenario.ActiveRingSet, Me, myu)
 
         End If
 
@@ -335,8 +335,8 @@ Partial Public Class Main
 
     Private Sub CloneScenario(ByVal sourceScenario As Scenario)
 
-        mst.SaveExpandedState()
-        mst.SaveScrollOffset(Nothing)
+        ProjectTreeControl.SaveExpandedState()
+        ProjectTreeControl.SaveScrollOffset(Nothing)
 
         'Create a clone and put it in the projects list
         Dim clone As Scenario = sourceScenario.Clone
@@ -367,7 +367,7 @@ Partial Public Class Main
             ' As with ring-set deletion, only Yes proceeds, and No is the default button.
             If Not dr = Windows.Forms.DialogResult.No Then
 
-                Me.myu.ActiveProject.Scenarios.Remove(mzc)
+                Me.myu.ActiveProject.Scenarios.Remove(ActiveScenario)
 
                 Me.Save()
 
@@ -435,7 +435,7 @@ Partial Public Class Main
     Private Sub HandleRingComboBoxSelectedIndexChanged(sender As Object, e As EventArgs) Handles ringComboBox.SelectedIndexChanged
 
         ' Reference comparison: the selection is taken only while the active ring set is myz.
-        If myu.ActiveProject.ActiveScenario.ActiveRingSet Is myz Then
+        If myu.ActiveProject.ActiveScenario.ActiveRingSet Is mySelectedRingSet Then
 
             If ringComboBox.SelectedItem IsNot Nothing Then
                 ' Each combo item's Tag must hold a RingEntity. DirectCast throws otherwise.

@@ -31,4 +31,14 @@ Partial Public Class Main
         ' was skipped. The footer is left empty.
         SuperTooltip1.SetSuperTooltip(Me.EmailLogsButton, New SuperTooltipInfo(Localizable.Forms.Main.HelpTab.str_Email_Logs, String.Empty, Localizable.Forms.Main.HelpTab.str_Email_Logs_Tooltip_Text, Nothing, Nothing, eTooltipColor.Default))
     End Sub
+
+    ''' <summary>Whether the localised texts of the shared resources (the help tab's log commands) are there.</summary>
+    Private Function LicenseDllLocalizationOK() As Boolean
+        Return Localizable.Forms.Main.HelpTab.str_Email_Logs IsNot Nothing
+    End Function
+
+    ''' <summary>Whether a customer's own help replaces the program's: none is built into this program.</summary>
+    Private Function UsesCustomerHelp() As Boolean
+        Return False
+    End Function
 End Class

@@ -34,8 +34,6 @@ Partial Public Class Main
     Private mxz As SlotGalleryBuilder2
     Private mya As GalleryBuilder2(Of Legend)
 
-    Private myy As RingEntity
-    Private mza As SlotPattern
 
     Private Sub DeleteSlotButtonClick(ByVal sender As Object, ByVal e As EventArgs) Handles deleteSlotButton.Click
         Dim message As String
@@ -62,11 +60,11 @@ Partial Public Class Main
     Private Sub StatusUpdateTick()
         Dim state As RingEntity.EditStates
 
-        If myy Is Nothing Then
+        If mySelectedRing Is Nothing Then
 
             editState2Label.Text = My.Resources.UI_Strings.str_Status_No_Ring_Selected
         Else
-            state = myy.EditState
+            state = mySelectedRing.EditState
             Select Case state
                 Case RingEntity.EditStates.Unedited
                     editState2Label.Text = My.Resources.UI_Strings.str_Status_Ring_Generated_Automatically
@@ -449,12 +447,12 @@ Partial Public Class Main
 
     ''' <summary>
     ''' Decides which of the three slot buttons are enabled. Locked holes on the current ring
-    ''' disable all three. Otherwise mza enables all three, and without mza only the slot
+    ''' disable all three. Otherwise a selected slot pattern enables all three, and without one only the slot
     ''' pattern button stays enabled.
     ''' </summary>
     Private Sub _UpdateSlotPatternActivation()
-        If mza IsNot Nothing Then
-            If myy IsNot Nothing AndAlso myy.ContainsLockedHoles Then
+        If component_slotPattern IsNot Nothing Then
+            If mySelectedRing IsNot Nothing AndAlso mySelectedRing.ContainsLockedHoles Then
                 SetToolbarButtonState(deleteSlotButton, False, False)
                 SetToolbarButtonState(slotParameters2Button, False, False)
                 SetToolbarButtonState(slotPatternButton, False, False)
@@ -465,7 +463,7 @@ Partial Public Class Main
                 SetToolbarButtonState(slotPatternButton, True, False)
             End If
         Else ' No type selected
-            If myy IsNot Nothing AndAlso myy.ContainsLockedHoles Then
+            If mySelectedRing IsNot Nothing AndAlso mySelectedRing.ContainsLockedHoles Then
                 SetToolbarButtonState(deleteSlotButton, False, False)
                 SetToolbarButtonState(slotParameters2Button, False, False)
                 SetToolbarButtonState(slotPatternButton, False, False)
@@ -491,6 +489,11 @@ Partial Public Class Main
             SetToolbarButtonState(ringCreationButton, projectAvailable, False)
         Next
 
+    End Sub
+
+    ''' <summary>The project tree's "explode slot": the slot of the selected ring becomes single holes.</summary>
+    Private Sub SlotExplodeMenu_Click(ByVal sender As Object, ByVal e As EventArgs)
+        myu.Actions.ExplodeSlot(myu.ActiveProject.ActiveScenario.ActiveRingSet.SelectedRing)
     End Sub
 
 End Class

@@ -52,7 +52,7 @@ Partial Public Class Main
     ''' </summary>
     Private Sub UpdateEnabledStatesRingButtons(ByVal ringEntity As RingEntity)
         If Not ringEntity Is Nothing Then
-            UpdateEnabledStatesRingButtons(True)
+            _UpdateProjectSpecificActivation(True)
             If ringEntity.ContainsLockedHoles Then
                 SetToolbarButtonState(Me.slotParameters2Button, False, False)
                 SetToolbarButtonState(Me.deleteSlotButton, False, False)
@@ -60,7 +60,7 @@ Partial Public Class Main
                 SetToolbarButtonState(Me.deleteRingButton, False, False)
             End If
         Else
-            UpdateEnabledStatesRingButtons(False)
+            _UpdateProjectSpecificActivation(False)
         End If
     End Sub
 #End Region 'Moved Private Methods from Main file
@@ -92,7 +92,7 @@ Partial Public Class Main
         ' file is attached as it stands on disk.
         AegisProjectPath = Path.Combine(myu.ActiveProject.Header.Location, myu.ActiveProject.Header.Id & ProjectConstants.ProjectFileExtension)
         If Not File.Exists(AegisProjectPath) Then
-            myu.ActiveProject.Save(calmeZo.Aegis.Base.Version.Current)
+            myu.ActiveProject.Save(calmeZo.Aegis.Base.Version.MostRecent)
         End If
         msgSB = New StringBuilder()
         msgSB.AppendLine(UI_Strings.str_Project_Details)
@@ -124,7 +124,7 @@ Partial Public Class Main
         ' Same rule as the single-project email: the project is saved only when its file is
         ' missing, so the first attachment always points at a file.
         If Not File.Exists(AegisProjectPath) Then
-            myu.ActiveProject.Save(calmeZo.Aegis.Base.Version.Current)
+            myu.ActiveProject.Save(calmeZo.Aegis.Base.Version.MostRecent)
         End If
         lstAttachments = New List(Of String)()
         lstAttachments.Add(AegisProjectPath)
@@ -228,7 +228,7 @@ Partial Public Class Main
                 lstImageGalleryAttachments.Add(fileNamePath)
                 ' Save image item to export directory.
                 Using sf = New GZipStream(New FileStream(fileNamePath, FileMode.Create), CompressionMode.Compress)
-                    imageItem.WriteToStream(sf, calmeZo.Aegis.Base.Version.Current)
+                    imageItem.WriteToStream(sf, calmeZo.Aegis.Base.Version.MostRecent)
                 End Using
             Next
         End If
@@ -265,7 +265,7 @@ Partial Public Class Main
         PrintMainForm()
     End Sub
 
-    Private Sub aegisPictureButton_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub aegisPictureButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles PrintPreviewMenuItem.Click
         PrintMainForm()
     End Sub
 
@@ -287,26 +287,26 @@ Partial Public Class Main
     End Sub
 
     Private Sub BackupSettingsButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BackupSettingsButton.Click
-        Dim backupArchiveFilePath As String = BackupSettings()
+        Dim backupArchiveFilePath As String = Get_default_backup_file_name()
         ' The second argument is False here and for the email copy, and True for the desktop and
         ' save-as copies.
-        RestoreSettingsToBackupArchive(backupArchiveFilePath, False)
+        ZipSettingsFolder(backupArchiveFilePath, False)
     End Sub
 
     Private Sub SaveToDesktopMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SaveToDesktopMenuItem.Click
-        Dim backupArchiveFilePath As String = BackupSettingsToFolder(Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
-        RestoreSettingsToBackupArchive(backupArchiveFilePath, True)
+        Dim backupArchiveFilePath As String = Full_backup_file_path(Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
+        ZipSettingsFolder(backupArchiveFilePath, True)
     End Sub
 
     Private Sub SaveSettingsAsMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SaveToMenuItem.Click
         Dim backupArchiveFilePath As String
         Dim savedArchiveFilePath As String
-        backupArchiveFilePath = BackupSettings()
+        backupArchiveFilePath = Get_default_backup_file_name()
         ' The save-as dialog starts in the folder of the backup that was just made. An empty
         ' result means cancel, and nothing further happens.
-        savedArchiveFilePath = SaveBackupArchiveAs(Path.GetDirectoryName(backupArchiveFilePath))
+        savedArchiveFilePath = GetNewFileNameForZipFile(Path.GetDirectoryName(backupArchiveFilePath))
         If Not String.IsNullOrEmpty(savedArchiveFilePath) Then
-            RestoreSettingsToBackupArchive(savedArchiveFilePath, True)
+            ZipSettingsFolder(savedArchiveFilePath, True)
         End If
     End Sub
 
@@ -330,8 +330,8 @@ Partial Public Class Main
             Directory.Delete(backupArchiveTempFolder, True)
         End If
         Directory.CreateDirectory(backupArchiveTempFolder)
-        backupArchiveFilePath = BackupSettingsToFolder(backupArchiveTempFolder)
-        RestoreSettingsToBackupArchive(backupArchiveFilePath, False)
+        backupArchiveFilePath = Full_backup_file_path(backupArchiveTempFolder)
+        ZipSettingsFolder(backupArchiveFilePath, False)
         ' Nothing is sent when no archive was produced.
         If File.Exists(backupArchiveFilePath) Then
             Dim subjectEmail As String

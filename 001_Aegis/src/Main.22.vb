@@ -37,7 +37,6 @@ Partial Public Class Main
     ''' <summary>
     ''' Blasts passed to the stope data exporter.
     ''' </summary>
-    Private mze As ObservableCollectionWithElementPropertyChanged(Of Blast)
 
 #Region "Menu: Help/Support"
     Private Sub EmailLogs(Optional ByVal includeAll As Boolean = False)
@@ -46,7 +45,7 @@ Partial Public Class Main
         If Not Directory.Exists(ProjectConstants.AegisLogsFolderPath) Then
             CustomMessageBox.ShowOk(Me, Localizable.Forms.Main.HelpTab.str_Email_Logs,
                                     String.Format(Localizable.Dialogs.str_Logs_Folder_Missing,
-                                                  ProjectConstants.AegisLogsFolderPath), MessageType.Information)
+                                                  ProjectConstants.AegisLogsFolderPath), MessageType.Info)
             Return
         End If
 
@@ -63,14 +62,14 @@ Partial Public Class Main
             ' Only these three failures are turned into messages; any other exception leaves
             ' this method.
             CustomMessageBox.ShowOk(Me, Localizable.Dialogs.str_Error_Attaching_Logs,
-                                    Localizable.Dialogs.str_No_Log_Files_Found, MessageType.Information)
+                                    Localizable.Dialogs.str_No_Log_Files_Found, MessageType.Info)
         Catch ex As FileTooLargeToAttachToEmailException
             CustomMessageBox.ShowOk(Me, Localizable.Dialogs.str_Error_Attaching_Logs,
-                                    Localizable.Dialogs.str_Too_Large_Log_Files_To_Attach, MessageType.Information)
+                                    Localizable.Dialogs.str_Too_Large_Log_Files_To_Attach, MessageType.Info)
         Catch ex As EmailHelperException
             CustomMessageBox.ShowOk(Me, Localizable.Dialogs.str_Error_Attaching_Logs,
                                     String.Format(Localizable.Dialogs.str_Error_Generating_Email, ex.Message),
-                                    MessageType.Information)
+                                    MessageType.Info)
         End Try
     End Sub
 
@@ -81,7 +80,7 @@ Partial Public Class Main
         Else
             CustomMessageBox.ShowOk(Me, Localizable.Forms.Main.HelpTab.str_Email_Logs,
                                     String.Format(Localizable.Dialogs.str_Logs_Folder_Missing,
-                                                  ProjectConstants.AegisLogsFolderPath), MessageType.Information)
+                                                  ProjectConstants.AegisLogsFolderPath), MessageType.Info)
         End If
     End Sub
 
@@ -106,11 +105,11 @@ Partial Public Class Main
         ' Slot parameters are edited only when the ring already has them. A ring tied to a
         ' blast is locked and gets a warning instead of the editor. Both paths return, so the
         ' call below runs only when there are no slot parameters.
-        If Not myy.SlotParameters Is Nothing Then
+        If Not mySelectedRing.SlotParameters Is Nothing Then
             If RingEntityAccessors.RingAssociatedWithBlast(myu.ActiveProject.ActiveScenario.ActiveRingSet.SelectedRing) = True Then
                 MessageBox.Show(Me, My.Resources.UI_Strings.str_Ring_is_locked_due_to_being_associated3, My.Resources.UI_Strings.str_Ring_Locked, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Else
-                ShowChildForm(New ChangeSlotParameters(Me.myu, myy))
+                ShowChildForm(New ChangeSlotParameters(Me.myu, mySelectedRing))
             End If
             Return
         End If
@@ -161,7 +160,7 @@ Partial Public Class Main
 
         ' The blast collection is handed to the exporter along with the stope data, and the
         ' unit system decides how values are written.
-        ExportStopeDataBaseClass.GetExporter(exportable, fileName, exportFormat, mze).Export(Me.myu.ActiveProject.Metric)
+        ExportStopeDataBaseClass.GetExporter(exportable, fileName, exportFormat, _blasts).Export(Me.myu.ActiveProject.Metric)
     End Sub
 
     Private Function PromptForDelimitedFileName(ByVal name As String, ByVal defaultFileName As String) As String

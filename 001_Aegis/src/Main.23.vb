@@ -20,7 +20,6 @@ Partial Public Class Main
     Implements IParentForm
     Implements INotifyPropertyChanged
 
-    Dim _ProjectDockContainerItem As DockContainerItem
     Private _blockModelOpacitySliderChanging As Boolean
     Private _settings As GlobalSettings
     Private _currentRingSet As RingSet
@@ -178,7 +177,7 @@ Partial Public Class Main
         ' The blast is made active before the isosurface form opens for it.
         Me.ActiveBlast = Me.ActiveScenario.ActiveBlast
 
-        Dim form As New IsosurfaceForm(_settings, Me.ActiveScenario.ActiveBlast, CadViewport)
+        Dim form As New IsosurfaceForm(_settings, CadViewport, Me.ActiveScenario.ActiveBlast)
         Me.ShowChildForm(form)
     End Sub
     Private Sub ActiveBlastColor_Click(sender As Object, e As EventArgs) Handles Blast_ChangeColorActiveButton.Click
@@ -278,9 +277,9 @@ Partial Public Class Main
         ' at fixed sites.
         Me.DotNetBarManager1.CloseAllDockContainerItems()
 
-        Me.DotNetBarManager1.OpenDockContainerDockSite(Me.ProjectDockableWindow, eDockSide.Left, New System.Drawing.Size(Me.LeftDockableWindow_Width(), 0))
+        Me.DotNetBarManager1.OpenDockContainerDockSite(Me.ProjectDockableWindow, eDockSide.Left, New System.Drawing.Size(GetProjectWindowWidth(), 0))
 
-        Me.DotNetBarManager1.OpenDockContainerDockSite(Me._ProjectDockContainerItem, eDockSide.Document, New System.Drawing.Size())
+        Me.DotNetBarManager1.OpenDockContainerDockSite(Me.mxn, eDockSide.Document, New System.Drawing.Size())
 
     End Sub
 
@@ -364,5 +363,30 @@ Partial Public Class Main
 
     Private Sub importBlockModelButton_Click(sender As Object, e As EventArgs) Handles importBlockModelButton.Click
         ShowChildForm(New BlockModelImport(_settings))
+    End Sub
+    ''' <summary>
+    ''' The distance from a ring's pivot to the dump pivot of its pictogram, asked of the user and offered
+    ''' as last stored by the ring point export; NaN when the user cancels or gives no number.
+    ''' </summary>
+    Private Function GetDistanceRingPivotToPictogramDump() As Double
+        Dim distance As Double = calmeZo.Utilities.Helpers.DictionaryHelpers.RetrieveValueFromDictionary(Of Double)(_settings.StringMap, "", 0.0)
+        Dim input As String = calmeZo.UI.Controls.Dialogs.DialogFactory.InputBox(My.Resources.UI_Strings.str_Distance_Ring_Pivot_To_Pictogram_Dump, My.Resources.UI_Strings.str_Ring_Points, distance.ToString(), False)
+        If String.IsNullOrEmpty(input) OrElse Not Double.TryParse(input, distance) Then Return Double.NaN
+        Return distance
+    End Function
+
+    ''' <summary>Renaming a ring set's holes edits the project: not in read-only mode.</summary>
+    Private ReadOnly Property AllowBatchRenameHoles As Boolean
+        Get
+            Return Not _settings.ReadOnlyMode
+        End Get
+    End Property
+
+    ''' <summary>Nothing sets it: while False the blast combo boxes list the active scenario's blasts.</summary>
+    Private AllowViewListOfBlastsInProject As Boolean
+
+    ''' <summary>The start's splash screen, if still there, shows no message of an earlier state.</summary>
+    Private Sub ResetSplashScreen()
+        If Global.ad.Main.Main5 IsNot Nothing Then Global.ad.Main.Main5.StatusMessage = String.Empty
     End Sub
 End Class

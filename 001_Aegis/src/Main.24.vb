@@ -39,7 +39,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub BlockModelEvaluationButton_Click(sender As Object, e As EventArgs) Handles BlockModelEvaluationButton.Click
+    Private Sub BlockModelEvaluationButton_Click(sender As Object, e As EventArgs) Handles BlockModelEvaluationButton.Click, BMEIsosurfaceButton.Click
         ShowChildForm(BMEWorkflowForm.CreateIsosurafceWorkflow(myGlobalSettings, myGlobalSettings.ActiveProject.ActiveScenario))
     End Sub
 
@@ -97,10 +97,10 @@ Partial Public Class Main
             If String.Compare(extension, ProjectConstants.ProjectFileExtension, True) = 0 Then
                 ' Cancel at the save prompt abandons the whole drop, including any mesh files
                 ' dropped with the project.
-                If PromptSaveChanges(My.Resources.UI_Strings.str_Open_Existing_Project_Save_Current, My.Resources.UI_Strings.str_Do_you_wish_to_save_the_changes_made_to) = DialogResult.Cancel Then
+                If HandlePendingChangesOnProjectExit(My.Resources.UI_Strings.str_Open_Existing_Project_Save_Current, My.Resources.UI_Strings.str_Do_you_wish_to_save_the_changes_made_to) = DialogResult.Cancel Then
                     Return
                 End If
-                OpenProject(fileName)
+                HandleLoadProjectFile(fileName)
             End If
             If ProjectConstants.Mesh_ValidMeshExtensions.Contains(extension) Then
                 meshFiles.Add(fileName)
@@ -385,7 +385,7 @@ Partial Public Class Main
         End Set
     End Property
 
-    Private Sub showProjectFieldButton_Click(sender As Object, e As EventArgs) Handles showGradeFieldButton.Click
+    Private Sub showProjectFieldButton_Click(sender As Object, e As EventArgs) Handles showGradeFieldButton.Click, showProjectFieldButton.Click
         ShowBlockModelAsGradeField = showGradeFieldButton.Checked
 
     End Sub
@@ -447,7 +447,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub driftApproximationButton_Click(sender As Object, e As EventArgs) Handles driftApproximationButton.Click
+    Private Sub driftApproximationButton_Click(sender As Object, e As EventArgs) Handles driftApproximationButton.Click, ApproximationButton.Click
         Dim form = New DriftApproximationForm(myGlobalSettings)
         ShowChildForm(form)
     End Sub

@@ -148,8 +148,8 @@ Partial Public Class Main
             ' than changed in place.
             closedMesh = New AegisMesh(m)
             closedMesh.closeBoundaries()
-            CADData.CADMeshes.Remove(m)
-            CADData.CADMeshes.Add(closedMesh)
+            myu.ActiveProject.CADMeshes.Remove(m)
+            myu.ActiveProject.CADMeshes.Add(closedMesh)
         End If
     End Sub
 
@@ -164,6 +164,11 @@ Partial Public Class Main
 
 
 #Region "Misc methods"
+
+    ''' <summary>Settings backups: a zip archive named after the time it was made.</summary>
+    Private Const SettingsBackupFileExtension As String = ".zip"
+    Private Const FileDateStringFormat As String = "yyyy-MM-dd_HH-mm-ss"
+    Private Const ext As String = "{0}{1}"
 
     Private Function Default_backup_file_name(ByVal file_extension As String) As String
         ' The timestamped name is format argument 0 and the extension is argument 1.
@@ -251,7 +256,7 @@ Partial Public Class Main
 
         ' The views are refreshed even when there is no active ring set. Each viewport may be
         ' Nothing.
-        If Not CadViewport Is Nothing Then CadViewport.UpdateView()
+        If Not CadViewport Is Nothing Then CadViewport.Invalidate()
         If Not StopeLayoutControl_other Is Nothing Then StopeLayoutControl_other.UpdateView()
         If Not HoleLayoutControl Is Nothing Then HoleLayoutControl.UpdateView()
     End Sub
@@ -344,6 +349,9 @@ Partial Public Class Main
 #End Region
 
     Private Sub Main_FormClosing(sender As Object, e As EventArgs) Handles MyBase.FormClosing
+        ' The window's size, state and place, which the next start reads back.
+        myu.SizeMap(MAIN_FORM_SIZE_KEY) = Tuple.Create(Size, CInt(WindowState), Location)
+        SaveDefaultDockManagerLayout()
         RemoveEventHandlers()
     End Sub
 

@@ -24,7 +24,7 @@ Partial Public Class Main
     Private _base_title As String
     Private _project_text As String
 
-    Private Property ControlsEnabled As Boolean
+    Public Property ControlsEnabled As Boolean Implements IParentForm.ControlsEnabled
         Set(value As Boolean)
             Logger.Debug(MethodBase.GetCurrentMethod().Name, _controls_enabled, value)
 
@@ -104,7 +104,7 @@ Partial Public Class Main
         MyBase.Focus()
     End Sub
 
-    Public ReadOnly Property BottomRight As System.Drawing.Point
+    Public ReadOnly Property BottomRight As System.Drawing.Point Implements IParentForm.BottomRight
         Get
             Return New System.Drawing.Point(Me.Right, Me.Bottom)
         End Get
@@ -114,7 +114,7 @@ Partial Public Class Main
         ' Saves only when automatic project save is on. Otherwise callers such as field deletion
         ' change the project in memory only.
         If _local_settings.Theme.AutomaticProjectSave Then
-            _save_project(False)
+            SaveAs(False)
         End If
     End Sub
 
@@ -158,7 +158,7 @@ Partial Public Class Main
         Dim allow_edit = _local_settings?.LicenseSettings IsNot Nothing AndAlso Not _local_settings.ReadOnlyMode
         ' Invoke runs the notification on the UI thread and waits for it, so listeners can touch
         ' controls. It needs the window handle to exist.
-        Me.Invoke(Sub() RaisePropertyChanged(e))
+        Me.Invoke(Sub() handleXyzChangedEvent(sender, e))
     End Sub
 
     Private Sub btn_analyzer_license_Click(sender As Object, e As EventArgs) Handles btn_analyzer_license.Click
@@ -338,7 +338,7 @@ Partial Public Class Main
 
     Private Sub changemaintxt()
         ' The base title is rebuilt on every call, so it reflects the license type at that moment.
-        _base_title = String.Format(UI_Strings.str_calmeZo_Aegis, fileImportNew.vsver(), AegisLicenseManager.LicenseType.GetDescription())
+        _base_title = String.Format(UI_Strings.str_calmeZo_Aegis, ProductInformation.VERSION, AegisLicenseManager.LicenseType.GetDescription())
 
         ' Whitespace-only project text counts as none. For example, "Pit A" gives "<base> - Pit
         ' A", while "  " gives just the base title.
@@ -398,4 +398,25 @@ Partial Public Class Main
     Private Shared Function NotesToolTipTextCreator(ByVal text As String, ByVal tips As Boolean, ByVal button As DevComponents.DotNetBar.BaseItem) As String
         Return setuptypestr(text, tips, button)
     End Function
+    ''' <summary>Whether the licence belongs to the licensing tab's kind (a server licence): the tab shows then.</summary>
+    Private ReadOnly Property IsLicensingTabCategory As Boolean
+        Get
+            Return ribbon_licensing.Visible
+        End Get
+    End Property
+
+    ''' <summary>Once the controls are enabled, the ribbon follows the active project again.</summary>
+    Private Sub RefreshControls()
+        If myu?.ActiveProject Is Nothing Then Return
+        ActiveProject_ActiveScenario_CollectionChanged(Nothing, Nothing)
+        BuildActiveBlastCombobox(ActiveScenario)
+        UpdateRibbons()
+        UpdateAutomaticMenu()
+    End Sub
+
+    ''' <summary>The bulk priming window opens centred over the main window.</summary>
+    Private Sub _primer_form_shown(sender As Object, e As EventArgs)
+        Dim form = DirectCast(sender, Form)
+        form.Location = New System.Drawing.Point(Left + (Width - form.Width) \ 2, Top + (Height - form.Height) \ 2)
+    End Sub
 End Class

@@ -239,7 +239,7 @@ Partial Public Class Main
             Dim items() As BaseItem = {bmFieldLabel, blockModelValueCOmboBox, wireframeBlockModelButton, blockModelOpacitySlider, showGradeFieldButton}
 
             For Each item In items
-                SetButtonState(item, _blockModel IsNot Nothing, item Is blockModelValueCOmboBox OrElse blockModelOpacitySlider Is item OrElse wireframeBlockModelButton Is item)
+                SetToolbarButtonState(item, _blockModel IsNot Nothing, item Is blockModelValueCOmboBox OrElse blockModelOpacitySlider Is item OrElse wireframeBlockModelButton Is item)
             Next
 
             UpdateBlockModelValues()
@@ -273,7 +273,7 @@ Partial Public Class Main
 
             DotNetBarManager1.LayoutDefinition = ee.Item
         Catch ex As Exception
-            ResetCustomProviderCombobox()
+            InitializeViewCombobox()
         End Try
 
     End Sub

@@ -34,14 +34,14 @@ Partial Public Class Main
 
     Private Async Sub changeConnection(sender As Object, e As EventArgs) Handles btn_read_only.Click
         Logger.Debug(My.Resources.uu20157271428a77)
-        Await Me.ModulChange(False)
+        Await Me.Btn_read_only_ClickAsync(False)
         Logger.Debug(My.Resources.uu20157281520c27)
     End Sub
 
-    Private Async Sub ModulChange(sender As Object, e As EventArgs)
+    Private Async Sub ModulChange(sender As Object, e As EventArgs) Handles btn_automatically_on_startup.Click
         Logger.Debug("")
         ' True selects editable mode; the read-only button passes False.
-        Await Me.ModulChange(True)
+        Await Me.Btn_read_only_ClickAsync(True)
         Logger.Debug(My.Resources.uu20157281520c27)
     End Sub
 

@@ -32,7 +32,7 @@ Partial Public Class Main
 		If myU?.Theme IsNot Nothing AndAlso myU.Theme.AutomaticProjectSave AndAlso Not String.IsNullOrEmpty(myU.ActiveProject.Header.Location) Then
 			If myU.Theme.AutomaticProjectSave Then
 				Logger.Debug(_AegisStrings.MainForm.ReadOnlyModeChecksFirstIsAutomaticProjectSaveIsOn)
-				Dim SaveResult = Me.SaveProject(False)
+				Dim SaveResult = Me.SaveAs(False)
 				' A Cancel or none result from SaveProject stops the switch and re-enables both
 				' buttons, so the mode never changes after a failed or cancelled save.
 				If SaveResult = ButtonPressed.Cancel OrElse SaveResult = ButtonPressed.none Then
@@ -43,10 +43,10 @@ Partial Public Class Main
 			End If
 		Else
 			Logger.Debug(_AegisStrings.MainForm.ReadOnlyModeCheckIfUserWantsToSaveFirst)
-			Dim res As DialogResult = Me.ShowQuestionSaveOrDiscard(My.Resources.UI_Strings.str_ReadOnlyModeSaveChanges, My.Resources.UI_Strings.str_ThereAreUnsavedChangesInYourProjectWouldYouLikeToSaveBeforeEnteringReadOnlyMode)
+			Dim res As DialogResult = Me.HandlePendingChanges(My.Resources.UI_Strings.str_ReadOnlyModeSaveChanges, My.Resources.UI_Strings.str_ThereAreUnsavedChangesInYourProjectWouldYouLikeToSaveBeforeEnteringReadOnlyMode)
 			If res = Windows.Forms.DialogResult.Yes Then
 				Logger.Debug(_AegisStrings.MainForm.ReadOnlyModeSaveAtUserRequest)
-				Dim SaveResult = Me.SaveProject(False)
+				Dim SaveResult = Me.SaveAs(False)
 				If SaveResult = ButtonPressed.Cancel OrElse SaveResult = ButtonPressed.none Then
 					btn_read_only.Enabled = True
 					btn_automatically_on_startup.Enabled = True

@@ -57,7 +57,7 @@ Partial Public Class Main
 
     Private Async Sub RequestExit(sender As Object, e As EventArgs)
         If myu.ActiveProject.IsDirty Then
-            Dim toSaveProject = AskToSaveChanges(My.Resources.UI_Strings.str_Exiting_Aegis_Save_Changes, My.Resources.UI_Strings.str_Do_you_wish_to_save_the_changes_made_to)
+            Dim toSaveProject = HandlePendingChanges(My.Resources.UI_Strings.str_Exiting_Aegis_Save_Changes, My.Resources.UI_Strings.str_Do_you_wish_to_save_the_changes_made_to)
             If toSaveProject = DialogResult.Yes Then
                 Try
                     myu.ActiveProject.Save()

@@ -29,7 +29,7 @@ Partial Public Class Main
 
         ' With no active project the flag is False, so every tooltip is built as for an
         ' editable project.
-        Dim isReadOnly As Boolean = If(myu.ActiveProject IsNot Nothing, myu.ActiveProject.ReadOnlyMode, False)
+        Dim isReadOnly As Boolean = If(myu.ActiveProject IsNot Nothing, myu.ReadOnlyMode, False)
 
         With SuperTooltip1
             ' Each call passes the title, the body text, the read-only flag and the item the
@@ -241,4 +241,13 @@ Partial Public Class Main
                              Main.NotesToolTipCreator(My.Resources.UI_Strings.str_Borrow_from_Designer, My.Resources.UI_Strings.str_Use_this_to_borrow_the_desig, False, btn_borrow_designer))
         End With
     End Sub
+    ''' <summary>Whether the active project may be edited: there is one and the program is not read-only.</summary>
+    Private Function CanEditProject() As Boolean
+        Return myu IsNot Nothing AndAlso myu.ActiveProject IsNot Nothing AndAlso Not myu.ReadOnlyMode
+    End Function
+
+    ''' <summary>Whether the window is being closed (disposed).</summary>
+    Private Function IsClosing() As Boolean
+        Return Disposing OrElse IsDisposed
+    End Function
 End Class

@@ -16,12 +16,12 @@ Partial Public Class Main
         InitializeMenus()
 
         'get settings from My.Settings
-        If myu.SizeMap.ContainsKey(String.Format(MAIN_FORM_SIZE_FORMAT, Name)) Then
+        If myu.SizeMap.ContainsKey(String.Format(MAIN_FORM_SIZE_KEY, Name)) Then
 
             ' The stored tuple holds size, window state and location in that order. If the saved
             ' location is no longer on any visible screen, the window is centred on the primary
             ' screen instead.
-            With myu.SizeMap(String.Format(MAIN_FORM_SIZE_FORMAT, Name))
+            With myu.SizeMap(String.Format(MAIN_FORM_SIZE_KEY, Name))
                 Size = .Item1
                 WindowState = .Item2
                 Location = .Item3
@@ -30,48 +30,31 @@ Partial Public Class Main
 
         End If
 
-        mybindingcontroller = New CalteNor.Common.Databinding.RecursiveDataBindingController(myu)
+        ' The ribbon follows the active project through its properties: the scenario, ring set and
+        ' ring combo boxes, the blast, ore, host rock, legend and block model items. Picking in a
+        ' combo box sets the property here, which the binding writes back to the project.
+        RecursiveDataBindingController = New CalteNor.Common.Databinding.RecursiveDataBindingController(myu)
 
-        With mybindingcontroller.BindingProperty("myu")
-            .Add(Me.ProjectTreeControl, "ItemSelectionSet", "ItemSelectionSet")
-            .Add(Me.CadViewport, "ViewBar", "ViewBar")
-            .Add(Me.CadViewport, "Layout", "Layout")
-            .Add(Me.CadViewport, "ActiveLayer", "ActiveLayer")
-            .Add(Me.CadViewport, "CadLayout", "CadLayout")
-            .Add(Me.CadViewport, "ActiveElement", "ActiveElement")
-            .Add(Me.CadViewport, "DisplaySet", "DisplaySet")
-            .Add(Me.CadViewport, "LayerSet", "LayerSet")
-            .Add(Me.CadViewport, "RenderMode", "RenderMode")
-            .Add(Me.CadViewport, "LineTypeControl", "LineTypeSet")
-            .Add(Me.CadViewport, "Origin", "Origin")
-            .Add(Me.CadViewport, "ViewRotation", "ViewRotation")
-            .Add(Me, "myu", "myu")
-            .Add(Me, "BeginNewRing", "BeginNewRing")
-            .Add(Me, "ReviseGeometryInfo", "RingGeometryVisible")
-
-            .Add(Me, "BindingProject", "BindingProject")
-            ' The bindings added through this controller resolve against BindingProject, not
-            ' against myu directly.
-            Dim grpPortBinding As CalteNor.Common.Databinding.RecursiveDataBindingController = .BindingProperty("BindingProject")
-            grpPortBinding.Add(Me, "PortCollection", "PortCollection")
-            grpPortBinding.Add(Me, "RingCollection", "RingCollection")
-            grpPortBinding.Add(Me, "RecordProvider", "RecordProvider")
-            grpPortBinding.Add(Me, "KeepWindowOpen", "KeepWindowOpen")
-            grpPortBinding.Add(Me, "FilePath", "FilePath")
-            grpPortBinding.Add(Me, "CurrentDirectory", "CurrentDirectory")
-            grpPortBinding.Add(Me, "ActivityMessage", "ActivityMessage")
-
-            ' Bound at the myu level, not under BindingProject, even though it follows those
-            ' lines.
-            .Add(Me, "EnableUI", "EnableUI")
-        End With
-
-        With mybindingcontroller.BindingProperty("myu").BindingProperty("ActiveRingControl")
-            .Add(Me, "ActiveRingEntity", "ActiveRingEntity")
-            .Add(Me, ACTIVEDRILLHOLE, ACTIVEDRILLHOLE)
-            .Add(Me, "ActiveStopeEntity", "ActiveStopeEntity")
-            .Add(Me, "ActiveRepository", "ActiveRepository")
-            .Add(Me, DrillRowLayout, DrillRowLayout)
+        With RecursiveDataBindingController.BindingProperty("ActiveProject")
+            .add(Me, "Scenarios", "Scenarios")
+            .add(Me, "ActiveScenario", "ActiveScenario")
+            .add(Me, "IsDirty", "IsDirty")
+            .add(Me, "ActiveOre", "Ore")
+            .add(Me, "ActiveHostRock", "HostRock")
+            .add(Me, "ActiveLegend", "Legend")
+            .add(Me, "BlockModel", "BlockModel")
+            With .BindingProperty("ActiveScenario")
+                .add(Me, "RingSets", "RingSets")
+                .add(Me, "SelectedRingSet", "ActiveRingSet")
+                .add(Me, "Blasts", "Blasts")
+                .add(Me, "ActiveBlast", "ActiveBlast")
+                .BindingProperty("ActiveRingSet").add(Me, "SelectedRing", "SelectedRing")
+            End With
+            With .BindingProperty("BlockModelDisplayParameters")
+                .add(Me, "BlockModelValueIndex", "BlockModelField")
+                .add(Me, "BlockModelFillOpacity", "FillOpacity")
+                .add(Me, "BlockModelLineOpacity", "LineOpacity")
+            End With
         End With
 
         ' Both items reflect one boolean, so exactly one of them is checked.
@@ -119,7 +102,7 @@ Partial Public Class Main
         ' Sorted by file name without folder or extension before wrapping. BindingList wraps this
         ' list rather than copying it, so later edits through recentDocumentsList change
         ' myu.RecentDocuments too.
-        myu.RecentDocuments.Sort(Function(a, b) Path.GetFileNameWithoutExtension(a.FileName).CompareTo(Path.GetFileNameWithoutExtension(b.FileName)))
+        myu.RecentDocuments.Sort(Function(a, b) Path.GetFileNameWithoutExtension(a.FilePath).CompareTo(Path.GetFileNameWithoutExtension(b.FilePath)))
         ProjectHeaders = New BindingList(Of ProjectHeader)(myu.RecentDocuments)
 
         UpdateRecentDocuments()
@@ -140,7 +123,7 @@ Partial Public Class Main
 
         ' Taken out of the form's own Controls so that the dock container is its only host.
         Me.Controls.Remove(CadViewport)
-        mxn = Me.DotNetBarManager1.CreateDockContainerItem(CadViewport, My.Resources.UI_Strings.str_View, Images.mesh_16x16_blue)
+        mxn = Me.DotNetBarManager1.CreateDockContainerItem(CadViewport, My.Resources.UI_Strings.str_View, My.Resources.mesh_16x16_blue)
         ' Only the viewport is opened in the document site here; the other dock items are created
         ' but not opened.
         DotNetBarManager1.OpenDockContainerDockSite(mxn, DevComponents.DotNetBar.eDockSide.Document, Nothing)
@@ -272,7 +255,7 @@ Partial Public Class Main
                             For Each innerCtrl As Control In panel.Controls
                                 Dim bar As RibbonBar = TryCast(innerCtrl, RibbonBar)
                                 If bar IsNot Nothing Then
-                                    bar.DialogLauncherButton = Images.ribbon_title_for_chinese16
+                                    bar.DialogLauncherButton = My.Resources.ribbon_title_for_chinese16
                                 End If
                             Next
                         End If
@@ -321,12 +304,48 @@ Partial Public Class Main
     ''' <remarks></remarks>
     Private Sub SubInvoker(ByVal message As String)
         ' Invoke is synchronous: the caller waits until the UI thread has written the message.
-        Me.Invoke(New ai(Sub() WriteActivityMessage(message)))
+        Me.Invoke(New MethodInvoker(Sub() WriteActivityMessage(message)))
     End Sub
 
     Private Sub PassiveSubInvoker(ByVal sender As Object, ByVal m As SimpleMessageEventArgs)
         SubInvoker(m.Message)
     End Sub
+
+    ''' <summary>The main window works on the repository the settings hold.</summary>
+    Private Sub AssignDefaultRepository()
+        FlatFileRepository = myu.ActiveRepository
+    End Sub
+
+    ''' <summary>The hover help of the ribbon's commands and menu items, as the read-only state gives it.</summary>
+    Private Sub InitializeMenus()
+        changeToolTips()
+    End Sub
+
+    ''' <summary>The texts and hover help of the log commands on the help tab.</summary>
+    Private Sub InitializeBackstageView()
+        LocalizeLogButtons()
+    End Sub
+
+    ''' <summary>The custom view combo box starts empty, with nothing to delete until a view is picked.</summary>
+    Private Sub InitializeViewCombobox()
+        CustomViewsComboBox.SelectedItem = Nothing
+        CustomViewDeleteButton.Enabled = False
+    End Sub
+
+    ''' <summary>Whether the legend combo box offers a new legend: not in read-only mode.</summary>
+    Private ReadOnly Property LegendComboOptions As Boolean
+        Get
+            Return Not myu.ReadOnlyMode
+        End Get
+    End Property
+
+    ''' <summary>Shows a message of the work under way on the status label.</summary>
+    Private Sub WriteActivityMessage(ByVal message As String)
+        editState2Label.Text = message
+    End Sub
+
+    ''' <summary>Name of the file whose presence in a site folder marks an alert for that site.</summary>
+    Private Const ALERT As String = "ALERT"
 
     Private Function OptionSiteCall(ByVal sitecall As String) As Boolean
         ' True only when the folder exists and contains the ALERT file; either one missing gives

@@ -72,7 +72,7 @@ Partial Public Class Main
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub handleXyzChangedEvent(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs) Handles AnalyzerOptions.XyzChanged
+    Private Sub handleXyzChangedEvent(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs)
         ' Logs every notification, including property names that no case below handles.
         Logger.Debug("XyzChanged: {propName}", e.PropertyName)
         ' Case labels must match the raised property names exactly, including case. Any name not
@@ -88,14 +88,14 @@ Partial Public Class Main
                 ' Enablement comes from the license state and the current tab, not from the
                 ' notified value. Return must be set first, because borrow is derived from it.
                 ' Outside the licensing tab, all three buttons are disabled.
-                btn_return_analyzer.Enabled = myAppSettings.HasAnalyzerLicense AndAlso IsLicensingTabCategory
+                btn_return_analyzer.Enabled = myu.HasAnalyzerLicense AndAlso IsLicensingTabCategory
                 btn_borrow_analyzer.Enabled = Not btn_return_analyzer.Enabled AndAlso IsLicensingTabCategory
                 btn_unlock_all.Enabled = IsLicensingTabCategory
 
             Case "isBorrowEnabled"
                 ' This is the mirror of the return case: borrow is set first and return is derived
                 ' from it. Within the licensing tab, exactly one of the two is enabled.
-                btn_borrow_analyzer.Enabled = Not myAppSettings.HasAnalyzerLicense AndAlso IsLicensingTabCategory
+                btn_borrow_analyzer.Enabled = Not myu.HasAnalyzerLicense AndAlso IsLicensingTabCategory
                 btn_return_analyzer.Enabled = Not btn_borrow_analyzer.Enabled AndAlso IsLicensingTabCategory
                 btn_unlock_all.Enabled = IsLicensingTabCategory
 

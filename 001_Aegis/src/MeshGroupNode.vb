@@ -48,7 +48,7 @@ Public Class MeshGroupNode
                     New ISupportsActions.Action(EXPORT_COMMAND, EXPORT_COMMAND, False, Nothing, Not _readonly, False),
                     New ISupportsActions.Action(OFFSET_COMMAND, OFFSET_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, CanEdit), CanEdit AndAlso Not _readonly, False),
                     New ISupportsActions.Action(UNGROUP_COMMAND, UNGROUP_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, CanEdit), CanEdit AndAlso Not _readonly, False) With {.GroupName = ""},
-                    New ISupportsActions.Action(MESH_PROPERTIES_COMMAND, MESH_PROPERTIES_COMMAND, False, My.Resources.Graphics_16x16.info_16x16, Not _readonly, False) With {.GroupName = ""}
+                    New ISupportsActions.Action(MESH_PROPERTIES_COMMAND, MESH_PROPERTIES_COMMAND, False, My.Resources.info_16x16, Not _readonly, False) With {.GroupName = ""}
                     }
             End If
 

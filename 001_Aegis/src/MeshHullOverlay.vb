@@ -39,6 +39,11 @@ Public Class MeshHullOverlay
 
 	Private _Mesh As Mesh
 
+	''' <summary>The hull of the mesh on the viewing plane, as its screen element computes it.</summary>
+	Public Sub New(mesh As Mesh)
+		_Mesh = mesh
+	End Sub
+
 	Public Property Mesh As Mesh
 		Get
 			Return Me._Mesh

@@ -54,8 +54,17 @@ Public Class MeshHullScreenElement
     Public Event HullReady(sender As Object, e As HullReadyEventArgs)
 
     Private _refreshHulls As Boolean
-    Private ReadOnly _refreshing As Boolean = False
-    Private ReadOnly _tasks As Dictionary(Of Mesh, Threading.Tasks.Task) = Nothing
+    Private ReadOnly _refreshing As Boolean
+    Private ReadOnly _tasks As Dictionary(Of Mesh, Threading.Tasks.Task)
+
+    ''' <summary>
+    ''' The hulls of the meshes on the viewing plane; they are computed (each on its own task) only
+    ''' where computeHulls is set, as when the view shows hulls.
+    ''' </summary>
+    Public Sub New(computeHulls As Boolean)
+        _refreshing = computeHulls
+        _tasks = New Dictionary(Of Mesh, Threading.Tasks.Task)
+    End Sub
     Protected Overrides Async Sub UpdateScreenPosition()
         If _refreshing Then
             _refreshHulls = False

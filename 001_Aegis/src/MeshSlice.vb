@@ -14,6 +14,12 @@ Public Class MeshSlice
     Private plane As CoordinatePlane3
 	Private displayStyle_ As PolygonStyle
     Public Const PI_DRAWING_STYLE As String="DrawingStyle"
+
+    ''' <summary>The outline of the mesh where the viewing plane cuts it.</summary>
+    Public Sub New(mesh As Mesh)
+        sliceMesh = mesh
+    End Sub
+
     Public Property DisplayStyle() As PolygonStyle
         Get
             ' default style is a black solid outline 1 unit thick; it is assigned through the

@@ -20,10 +20,16 @@ Public Class MoveRings
 #End Region
 
 #Region "Methods"
+    ''' <summary>Moves the chosen rings of the active ring set along its reference line.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+    End Sub
+
     Private Sub MoveRings_Load(sender As Object, e As EventArgs) Handles Me.Load
 
         Me.DirectionComboBox.Initialize(GetType(MeasureFrom), MeasureFrom.MoveToEndOfReferenceLine, 0)
-        Me.DistanceInputTextBox.Initialize(New UUBase.Common.Math.Units.LengthConverter(1), 1, 3, _global.ActiveProject.Metric, 3)
+        ControlExtensions.Initialize(Me.DistanceInputTextBox, New UUBase.Common.Math.Units.LengthConverter(1), 1, 3, _global.ActiveProject.Metric, 3)
 
         ' Without an active ring set, the tree is left unfilled and no change handlers are
         ' attached.

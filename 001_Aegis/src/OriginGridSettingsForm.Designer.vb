@@ -218,7 +218,7 @@ Partial Class OriginGridSettingsForm
         Me.ud_LabelRounding_Y.FreeTextEntryMode = True
         Me.ud_LabelRounding_Y.Increment = 1.0R
         Me.ud_LabelRounding_Y.Name = "ud_LabelRounding_Y"
-        Me.SuperTooltip1.SetSuperTooltip(Me.ud_LabelRounding_Y, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ud_LabelRounding_Y.SuperTooltip"), resources.GetString("ud_LabelRounding_Y.SuperTooltip1"), resources.GetString("ud_LabelRounding_Y.SuperTooltip2"), My.Resources.az.decimal_increase_64x64, CType(resources.GetObject("ud_LabelRounding_Y.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("ud_LabelRounding_Y.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ud_LabelRounding_Y, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ud_LabelRounding_Y.SuperTooltip"), resources.GetString("ud_LabelRounding_Y.SuperTooltip1"), resources.GetString("ud_LabelRounding_Y.SuperTooltip2"), My.Resources.decimal_increase_64x64, CType(resources.GetObject("ud_LabelRounding_Y.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("ud_LabelRounding_Y.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'chb_labelAuto_y
         '
@@ -230,7 +230,7 @@ Partial Class OriginGridSettingsForm
         Me.chb_labelAuto_y.FocusCuesEnabled = False
         Me.chb_labelAuto_y.Name = "chb_labelAuto_y"
         Me.chb_labelAuto_y.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.chb_labelAuto_y, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("chb_labelAuto_y.SuperTooltip"), resources.GetString("chb_labelAuto_y.SuperTooltip1"), resources.GetString("chb_labelAuto_y.SuperTooltip2"), My.Resources.az.no_rounding_64x64, CType(resources.GetObject("chb_labelAuto_y.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("chb_labelAuto_y.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.chb_labelAuto_y, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("chb_labelAuto_y.SuperTooltip"), resources.GetString("chb_labelAuto_y.SuperTooltip1"), resources.GetString("chb_labelAuto_y.SuperTooltip2"), My.Resources.no_rounding_64x64, CType(resources.GetObject("chb_labelAuto_y.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("chb_labelAuto_y.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'LabelX30
         '
@@ -261,7 +261,7 @@ Partial Class OriginGridSettingsForm
         Me.sw_yAxisShowLabels.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
         Me.sw_yAxisShowLabels.Name = "sw_yAxisShowLabels"
         Me.sw_yAxisShowLabels.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.sw_yAxisShowLabels, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("sw_yAxisShowLabels.SuperTooltip"), resources.GetString("sw_yAxisShowLabels.SuperTooltip1"), resources.GetString("sw_yAxisShowLabels.SuperTooltip2"), My.Resources.az.grid_labels_show_64x64, CType(resources.GetObject("sw_yAxisShowLabels.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("sw_yAxisShowLabels.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.sw_yAxisShowLabels, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("sw_yAxisShowLabels.SuperTooltip"), resources.GetString("sw_yAxisShowLabels.SuperTooltip1"), resources.GetString("sw_yAxisShowLabels.SuperTooltip2"), My.Resources.grid_labels_show_64x64, CType(resources.GetObject("sw_yAxisShowLabels.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("sw_yAxisShowLabels.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         Me.sw_yAxisShowLabels.Value = True
         Me.sw_yAxisShowLabels.ValueObject = "Y"
         '
@@ -283,7 +283,7 @@ Partial Class OriginGridSettingsForm
         Me.txt_yAxisSuffix.ButtonCustom2.Tooltip = resources.GetString("txt_yAxisSuffix.ButtonCustom2.Tooltip")
         Me.txt_yAxisSuffix.Name = "txt_yAxisSuffix"
         Me.txt_yAxisSuffix.PreventEnterBeep = True
-        Me.SuperTooltip1.SetSuperTooltip(Me.txt_yAxisSuffix, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("txt_yAxisSuffix.SuperTooltip"), resources.GetString("txt_yAxisSuffix.SuperTooltip1"), resources.GetString("txt_yAxisSuffix.SuperTooltip2"), My.Resources.az.suffix_64x64, CType(resources.GetObject("txt_yAxisSuffix.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("txt_yAxisSuffix.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.txt_yAxisSuffix, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("txt_yAxisSuffix.SuperTooltip"), resources.GetString("txt_yAxisSuffix.SuperTooltip1"), resources.GetString("txt_yAxisSuffix.SuperTooltip2"), My.Resources.suffix_64x64, CType(resources.GetObject("txt_yAxisSuffix.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("txt_yAxisSuffix.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'txt_yAxisPrefix
         '
@@ -303,7 +303,7 @@ Partial Class OriginGridSettingsForm
         Me.txt_yAxisPrefix.ButtonCustom2.Tooltip = resources.GetString("txt_yAxisPrefix.ButtonCustom2.Tooltip")
         Me.txt_yAxisPrefix.Name = "txt_yAxisPrefix"
         Me.txt_yAxisPrefix.PreventEnterBeep = True
-        Me.SuperTooltip1.SetSuperTooltip(Me.txt_yAxisPrefix, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("txt_yAxisPrefix.SuperTooltip"), resources.GetString("txt_yAxisPrefix.SuperTooltip1"), resources.GetString("txt_yAxisPrefix.SuperTooltip2"), My.Resources.az.prefix_64x64, CType(resources.GetObject("txt_yAxisPrefix.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("txt_yAxisPrefix.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.txt_yAxisPrefix, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("txt_yAxisPrefix.SuperTooltip"), resources.GetString("txt_yAxisPrefix.SuperTooltip1"), resources.GetString("txt_yAxisPrefix.SuperTooltip2"), My.Resources.prefix_64x64, CType(resources.GetObject("txt_yAxisPrefix.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("txt_yAxisPrefix.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'LabelX20
         '
@@ -450,7 +450,7 @@ Partial Class OriginGridSettingsForm
         Me.undt_yAxisMajorStep.MinValue = 0.0R
         Me.undt_yAxisMajorStep.Name = "undt_yAxisMajorStep"
         Me.undt_yAxisMajorStep.ShowUpDown = True
-        Me.SuperTooltip1.SetSuperTooltip(Me.undt_yAxisMajorStep, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("undt_yAxisMajorStep.SuperTooltip"), resources.GetString("undt_yAxisMajorStep.SuperTooltip1"), resources.GetString("undt_yAxisMajorStep.SuperTooltip2"), My.Resources.az.grid_major_lines_64x64, CType(resources.GetObject("undt_yAxisMajorStep.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("undt_yAxisMajorStep.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.undt_yAxisMajorStep, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("undt_yAxisMajorStep.SuperTooltip"), resources.GetString("undt_yAxisMajorStep.SuperTooltip1"), resources.GetString("undt_yAxisMajorStep.SuperTooltip2"), My.Resources.grid_major_lines_64x64, CType(resources.GetObject("undt_yAxisMajorStep.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("undt_yAxisMajorStep.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         LengthConverter16.TargetIndex = 3
         Me.undt_yAxisMajorStep.UnitConverter = LengthConverter16
         '
@@ -497,7 +497,7 @@ Partial Class OriginGridSettingsForm
         Me.undt_yAxisStepSize.MinValue = 0.0R
         Me.undt_yAxisStepSize.Name = "undt_yAxisStepSize"
         Me.undt_yAxisStepSize.ShowUpDown = True
-        Me.SuperTooltip1.SetSuperTooltip(Me.undt_yAxisStepSize, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("undt_yAxisStepSize.SuperTooltip"), resources.GetString("undt_yAxisStepSize.SuperTooltip1"), resources.GetString("undt_yAxisStepSize.SuperTooltip2"), My.Resources.az.grid_minor_lines_64x64, CType(resources.GetObject("undt_yAxisStepSize.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("undt_yAxisStepSize.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.undt_yAxisStepSize, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("undt_yAxisStepSize.SuperTooltip"), resources.GetString("undt_yAxisStepSize.SuperTooltip1"), resources.GetString("undt_yAxisStepSize.SuperTooltip2"), My.Resources.grid_minor_lines_64x64, CType(resources.GetObject("undt_yAxisStepSize.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("undt_yAxisStepSize.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         LengthConverter17.TargetIndex = 3
         Me.undt_yAxisStepSize.UnitConverter = LengthConverter17
         '
@@ -514,7 +514,7 @@ Partial Class OriginGridSettingsForm
         'pb_warning_yAxis
         '
         resources.ApplyResources(Me.pb_warning_yAxis, "pb_warning_yAxis")
-        Me.pb_warning_yAxis.Image = My.Resources.az.info_16x16
+        Me.pb_warning_yAxis.Image = My.Resources.info_16x16
         Me.pb_warning_yAxis.Name = "pb_warning_yAxis"
         Me.SuperTooltip1.SetSuperTooltip(Me.pb_warning_yAxis, CType(resources.GetObject("pb_warning_yAxis.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
         Me.pb_warning_yAxis.TabStop = False
@@ -538,7 +538,7 @@ Partial Class OriginGridSettingsForm
         Me.sw_yAxis_automatic.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
         Me.sw_yAxis_automatic.Name = "sw_yAxis_automatic"
         Me.sw_yAxis_automatic.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.sw_yAxis_automatic, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("sw_yAxis_automatic.SuperTooltip"), resources.GetString("sw_yAxis_automatic.SuperTooltip1"), resources.GetString("sw_yAxis_automatic.SuperTooltip2"), My.Resources.az.grid_automatic_steps_64x64, CType(resources.GetObject("sw_yAxis_automatic.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("sw_yAxis_automatic.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.sw_yAxis_automatic, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("sw_yAxis_automatic.SuperTooltip"), resources.GetString("sw_yAxis_automatic.SuperTooltip1"), resources.GetString("sw_yAxis_automatic.SuperTooltip2"), My.Resources.grid_automatic_steps_64x64, CType(resources.GetObject("sw_yAxis_automatic.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("sw_yAxis_automatic.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         Me.sw_yAxis_automatic.Value = True
         Me.sw_yAxis_automatic.ValueObject = "Y"
         '
@@ -656,7 +656,7 @@ Partial Class OriginGridSettingsForm
         Me.ls_yAxis.ShowLineWidthOptions = True
         Me.ls_yAxis.ShowTransparencyOptions = True
         Me.ls_yAxis.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.ls_yAxis, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ls_yAxis.SuperTooltip"), resources.GetString("ls_yAxis.SuperTooltip1"), resources.GetString("ls_yAxis.SuperTooltip2"), My.Resources.az.grid_axis_lines_style_64x64, CType(resources.GetObject("ls_yAxis.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("ls_yAxis.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ls_yAxis, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ls_yAxis.SuperTooltip"), resources.GetString("ls_yAxis.SuperTooltip1"), resources.GetString("ls_yAxis.SuperTooltip2"), My.Resources.grid_axis_lines_style_64x64, CType(resources.GetObject("ls_yAxis.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("ls_yAxis.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'sw_yAxis
         '
@@ -667,7 +667,7 @@ Partial Class OriginGridSettingsForm
         Me.sw_yAxis.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
         Me.sw_yAxis.Name = "sw_yAxis"
         Me.sw_yAxis.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.sw_yAxis, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("sw_yAxis.SuperTooltip"), resources.GetString("sw_yAxis.SuperTooltip1"), resources.GetString("sw_yAxis.SuperTooltip2"), My.Resources.az.grid_axis_lines_show_64x64, CType(resources.GetObject("sw_yAxis.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("sw_yAxis.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.sw_yAxis, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("sw_yAxis.SuperTooltip"), resources.GetString("sw_yAxis.SuperTooltip1"), resources.GetString("sw_yAxis.SuperTooltip2"), My.Resources.grid_axis_lines_show_64x64, CType(resources.GetObject("sw_yAxis.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("sw_yAxis.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         Me.sw_yAxis.Value = True
         Me.sw_yAxis.ValueObject = "Y"
         '
@@ -706,7 +706,7 @@ Partial Class OriginGridSettingsForm
         Me.ls_yAxisMinorLines.ShowLineWidthOptions = True
         Me.ls_yAxisMinorLines.ShowTransparencyOptions = True
         Me.ls_yAxisMinorLines.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.ls_yAxisMinorLines, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ls_yAxisMinorLines.SuperTooltip"), resources.GetString("ls_yAxisMinorLines.SuperTooltip1"), resources.GetString("ls_yAxisMinorLines.SuperTooltip2"), My.Resources.az.grid_minor_lines_style_64x64, CType(resources.GetObject("ls_yAxisMinorLines.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("ls_yAxisMinorLines.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ls_yAxisMinorLines, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ls_yAxisMinorLines.SuperTooltip"), resources.GetString("ls_yAxisMinorLines.SuperTooltip1"), resources.GetString("ls_yAxisMinorLines.SuperTooltip2"), My.Resources.grid_minor_lines_style_64x64, CType(resources.GetObject("ls_yAxisMinorLines.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("ls_yAxisMinorLines.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'LabelX15
         '
@@ -753,7 +753,7 @@ Partial Class OriginGridSettingsForm
         Me.ls_yAxisMajorLines.ShowLineWidthOptions = True
         Me.ls_yAxisMajorLines.ShowTransparencyOptions = True
         Me.ls_yAxisMajorLines.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.ls_yAxisMajorLines, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ls_yAxisMajorLines.SuperTooltip"), resources.GetString("ls_yAxisMajorLines.SuperTooltip1"), resources.GetString("ls_yAxisMajorLines.SuperTooltip2"), My.Resources.az.grid_major_lines_style_64x64, CType(resources.GetObject("ls_yAxisMajorLines.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("ls_yAxisMajorLines.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ls_yAxisMajorLines, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ls_yAxisMajorLines.SuperTooltip"), resources.GetString("ls_yAxisMajorLines.SuperTooltip1"), resources.GetString("ls_yAxisMajorLines.SuperTooltip2"), My.Resources.grid_major_lines_style_64x64, CType(resources.GetObject("ls_yAxisMajorLines.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("ls_yAxisMajorLines.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'sw_yAxisMinor
         '
@@ -764,7 +764,7 @@ Partial Class OriginGridSettingsForm
         Me.sw_yAxisMinor.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
         Me.sw_yAxisMinor.Name = "sw_yAxisMinor"
         Me.sw_yAxisMinor.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.sw_yAxisMinor, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("sw_yAxisMinor.SuperTooltip"), resources.GetString("sw_yAxisMinor.SuperTooltip1"), resources.GetString("sw_yAxisMinor.SuperTooltip2"), My.Resources.az.grid_minor_lines_show_64x64, CType(resources.GetObject("sw_yAxisMinor.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("sw_yAxisMinor.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.sw_yAxisMinor, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("sw_yAxisMinor.SuperTooltip"), resources.GetString("sw_yAxisMinor.SuperTooltip1"), resources.GetString("sw_yAxisMinor.SuperTooltip2"), My.Resources.grid_minor_lines_show_64x64, CType(resources.GetObject("sw_yAxisMinor.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("sw_yAxisMinor.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         Me.sw_yAxisMinor.Value = True
         Me.sw_yAxisMinor.ValueObject = "Y"
         '
@@ -787,7 +787,7 @@ Partial Class OriginGridSettingsForm
         Me.sw_yAxisMajor.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
         Me.sw_yAxisMajor.Name = "sw_yAxisMajor"
         Me.sw_yAxisMajor.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.sw_yAxisMajor, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("sw_yAxisMajor.SuperTooltip"), resources.GetString("sw_yAxisMajor.SuperTooltip1"), resources.GetString("sw_yAxisMajor.SuperTooltip2"), My.Resources.az.grid_major_lines_show_64x64, CType(resources.GetObject("sw_yAxisMajor.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("sw_yAxisMajor.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.sw_yAxisMajor, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("sw_yAxisMajor.SuperTooltip"), resources.GetString("sw_yAxisMajor.SuperTooltip1"), resources.GetString("sw_yAxisMajor.SuperTooltip2"), My.Resources.grid_major_lines_show_64x64, CType(resources.GetObject("sw_yAxisMajor.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("sw_yAxisMajor.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         Me.sw_yAxisMajor.Value = True
         Me.sw_yAxisMajor.ValueObject = "Y"
         '
@@ -961,7 +961,7 @@ Partial Class OriginGridSettingsForm
         Me.chb_labelAuto_x.FocusCuesEnabled = False
         Me.chb_labelAuto_x.Name = "chb_labelAuto_x"
         Me.chb_labelAuto_x.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.chb_labelAuto_x, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("chb_labelAuto_x.SuperTooltip"), resources.GetString("chb_labelAuto_x.SuperTooltip1"), resources.GetString("chb_labelAuto_x.SuperTooltip2"), My.Resources.az.no_rounding_64x64, CType(resources.GetObject("chb_labelAuto_x.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("chb_labelAuto_x.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.chb_labelAuto_x, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("chb_labelAuto_x.SuperTooltip"), resources.GetString("chb_labelAuto_x.SuperTooltip1"), resources.GetString("chb_labelAuto_x.SuperTooltip2"), My.Resources.no_rounding_64x64, CType(resources.GetObject("chb_labelAuto_x.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("chb_labelAuto_x.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'ud_LabelRounding_X
         '
@@ -1003,7 +1003,7 @@ Partial Class OriginGridSettingsForm
         Me.ud_LabelRounding_X.MaxValue = 1000.0R
         Me.ud_LabelRounding_X.MinValue = 1.0E-06R
         Me.ud_LabelRounding_X.Name = "ud_LabelRounding_X"
-        Me.SuperTooltip1.SetSuperTooltip(Me.ud_LabelRounding_X, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ud_LabelRounding_X.SuperTooltip"), resources.GetString("ud_LabelRounding_X.SuperTooltip1"), resources.GetString("ud_LabelRounding_X.SuperTooltip2"), My.Resources.az.decimal_increase_64x64, CType(resources.GetObject("ud_LabelRounding_X.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("ud_LabelRounding_X.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ud_LabelRounding_X, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ud_LabelRounding_X.SuperTooltip"), resources.GetString("ud_LabelRounding_X.SuperTooltip1"), resources.GetString("ud_LabelRounding_X.SuperTooltip2"), My.Resources.decimal_increase_64x64, CType(resources.GetObject("ud_LabelRounding_X.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("ud_LabelRounding_X.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         Me.ud_LabelRounding_X.Value = 1.0E-06R
         '
         'lbl_Labels_copyFromY
@@ -1025,7 +1025,7 @@ Partial Class OriginGridSettingsForm
         Me.sw_xAxisShowLabels.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
         Me.sw_xAxisShowLabels.Name = "sw_xAxisShowLabels"
         Me.sw_xAxisShowLabels.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.sw_xAxisShowLabels, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("sw_xAxisShowLabels.SuperTooltip"), resources.GetString("sw_xAxisShowLabels.SuperTooltip1"), resources.GetString("sw_xAxisShowLabels.SuperTooltip2"), My.Resources.az.grid_labels_show_64x64, CType(resources.GetObject("sw_xAxisShowLabels.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("sw_xAxisShowLabels.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.sw_xAxisShowLabels, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("sw_xAxisShowLabels.SuperTooltip"), resources.GetString("sw_xAxisShowLabels.SuperTooltip1"), resources.GetString("sw_xAxisShowLabels.SuperTooltip2"), My.Resources.grid_labels_show_64x64, CType(resources.GetObject("sw_xAxisShowLabels.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("sw_xAxisShowLabels.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         Me.sw_xAxisShowLabels.Value = True
         Me.sw_xAxisShowLabels.ValueObject = "Y"
         '
@@ -1047,7 +1047,7 @@ Partial Class OriginGridSettingsForm
         Me.txt_xAxisSuffix.ButtonCustom2.Tooltip = resources.GetString("txt_xAxisSuffix.ButtonCustom2.Tooltip")
         Me.txt_xAxisSuffix.Name = "txt_xAxisSuffix"
         Me.txt_xAxisSuffix.PreventEnterBeep = True
-        Me.SuperTooltip1.SetSuperTooltip(Me.txt_xAxisSuffix, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("txt_xAxisSuffix.SuperTooltip"), resources.GetString("txt_xAxisSuffix.SuperTooltip1"), resources.GetString("txt_xAxisSuffix.SuperTooltip2"), My.Resources.az.suffix_64x64, CType(resources.GetObject("txt_xAxisSuffix.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("txt_xAxisSuffix.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.txt_xAxisSuffix, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("txt_xAxisSuffix.SuperTooltip"), resources.GetString("txt_xAxisSuffix.SuperTooltip1"), resources.GetString("txt_xAxisSuffix.SuperTooltip2"), My.Resources.suffix_64x64, CType(resources.GetObject("txt_xAxisSuffix.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("txt_xAxisSuffix.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'txt_xAxisPrefix
         '
@@ -1067,7 +1067,7 @@ Partial Class OriginGridSettingsForm
         Me.txt_xAxisPrefix.ButtonCustom2.Tooltip = resources.GetString("txt_xAxisPrefix.ButtonCustom2.Tooltip")
         Me.txt_xAxisPrefix.Name = "txt_xAxisPrefix"
         Me.txt_xAxisPrefix.PreventEnterBeep = True
-        Me.SuperTooltip1.SetSuperTooltip(Me.txt_xAxisPrefix, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("txt_xAxisPrefix.SuperTooltip"), resources.GetString("txt_xAxisPrefix.SuperTooltip1"), resources.GetString("txt_xAxisPrefix.SuperTooltip2"), My.Resources.az.prefix_64x64, CType(resources.GetObject("txt_xAxisPrefix.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("txt_xAxisPrefix.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.txt_xAxisPrefix, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("txt_xAxisPrefix.SuperTooltip"), resources.GetString("txt_xAxisPrefix.SuperTooltip1"), resources.GetString("txt_xAxisPrefix.SuperTooltip2"), My.Resources.prefix_64x64, CType(resources.GetObject("txt_xAxisPrefix.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("txt_xAxisPrefix.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'LabelX11
         '
@@ -1115,7 +1115,7 @@ Partial Class OriginGridSettingsForm
         TextStyle4.TextFont = New System.Drawing.Font("Microsoft Sans Serif", 12.0!)
         Me.ts_xAxisLabels.SelectedTextStyle = TextStyle4
         Me.ts_xAxisLabels.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.ts_xAxisLabels, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ts_xAxisLabels.SuperTooltip"), resources.GetString("ts_xAxisLabels.SuperTooltip1"), resources.GetString("ts_xAxisLabels.SuperTooltip2"), My.Resources.az.font_style_64x64, CType(resources.GetObject("ts_xAxisLabels.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("ts_xAxisLabels.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ts_xAxisLabels, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ts_xAxisLabels.SuperTooltip"), resources.GetString("ts_xAxisLabels.SuperTooltip1"), resources.GetString("ts_xAxisLabels.SuperTooltip2"), My.Resources.font_style_64x64, CType(resources.GetObject("ts_xAxisLabels.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("ts_xAxisLabels.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'LabelX3
         '
@@ -1221,7 +1221,7 @@ Partial Class OriginGridSettingsForm
         Me.ls_xAxis.ShowLineWidthOptions = True
         Me.ls_xAxis.ShowTransparencyOptions = True
         Me.ls_xAxis.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.ls_xAxis, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ls_xAxis.SuperTooltip"), resources.GetString("ls_xAxis.SuperTooltip1"), resources.GetString("ls_xAxis.SuperTooltip2"), My.Resources.az.grid_axis_lines_style_64x64, CType(resources.GetObject("ls_xAxis.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("ls_xAxis.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ls_xAxis, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ls_xAxis.SuperTooltip"), resources.GetString("ls_xAxis.SuperTooltip1"), resources.GetString("ls_xAxis.SuperTooltip2"), My.Resources.grid_axis_lines_style_64x64, CType(resources.GetObject("ls_xAxis.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("ls_xAxis.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'sw_xAxis
         '
@@ -1232,7 +1232,7 @@ Partial Class OriginGridSettingsForm
         Me.sw_xAxis.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
         Me.sw_xAxis.Name = "sw_xAxis"
         Me.sw_xAxis.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.sw_xAxis, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("sw_xAxis.SuperTooltip"), resources.GetString("sw_xAxis.SuperTooltip1"), resources.GetString("sw_xAxis.SuperTooltip2"), My.Resources.az.grid_axis_lines_show_64x64, CType(resources.GetObject("sw_xAxis.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("sw_xAxis.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.sw_xAxis, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("sw_xAxis.SuperTooltip"), resources.GetString("sw_xAxis.SuperTooltip1"), resources.GetString("sw_xAxis.SuperTooltip2"), My.Resources.grid_axis_lines_show_64x64, CType(resources.GetObject("sw_xAxis.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("sw_xAxis.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         Me.sw_xAxis.Value = True
         Me.sw_xAxis.ValueObject = "Y"
         '
@@ -1271,7 +1271,7 @@ Partial Class OriginGridSettingsForm
         Me.ls_xAxisMinorLines.ShowLineWidthOptions = True
         Me.ls_xAxisMinorLines.ShowTransparencyOptions = True
         Me.ls_xAxisMinorLines.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.ls_xAxisMinorLines, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ls_xAxisMinorLines.SuperTooltip"), resources.GetString("ls_xAxisMinorLines.SuperTooltip1"), resources.GetString("ls_xAxisMinorLines.SuperTooltip2"), My.Resources.az.grid_minor_lines_style_64x64, CType(resources.GetObject("ls_xAxisMinorLines.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("ls_xAxisMinorLines.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ls_xAxisMinorLines, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ls_xAxisMinorLines.SuperTooltip"), resources.GetString("ls_xAxisMinorLines.SuperTooltip1"), resources.GetString("ls_xAxisMinorLines.SuperTooltip2"), My.Resources.grid_minor_lines_style_64x64, CType(resources.GetObject("ls_xAxisMinorLines.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("ls_xAxisMinorLines.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'LabelX8
         '
@@ -1318,7 +1318,7 @@ Partial Class OriginGridSettingsForm
         Me.ls_xAxisMajorLines.ShowLineWidthOptions = True
         Me.ls_xAxisMajorLines.ShowTransparencyOptions = True
         Me.ls_xAxisMajorLines.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.ls_xAxisMajorLines, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ls_xAxisMajorLines.SuperTooltip"), resources.GetString("ls_xAxisMajorLines.SuperTooltip1"), resources.GetString("ls_xAxisMajorLines.SuperTooltip2"), My.Resources.az.grid_major_lines_style_64x64, CType(resources.GetObject("ls_xAxisMajorLines.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("ls_xAxisMajorLines.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ls_xAxisMajorLines, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ls_xAxisMajorLines.SuperTooltip"), resources.GetString("ls_xAxisMajorLines.SuperTooltip1"), resources.GetString("ls_xAxisMajorLines.SuperTooltip2"), My.Resources.grid_major_lines_style_64x64, CType(resources.GetObject("ls_xAxisMajorLines.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("ls_xAxisMajorLines.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'sw_xAxisMinor
         '
@@ -1329,7 +1329,7 @@ Partial Class OriginGridSettingsForm
         Me.sw_xAxisMinor.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
         Me.sw_xAxisMinor.Name = "sw_xAxisMinor"
         Me.sw_xAxisMinor.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.sw_xAxisMinor, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("sw_xAxisMinor.SuperTooltip"), resources.GetString("sw_xAxisMinor.SuperTooltip1"), resources.GetString("sw_xAxisMinor.SuperTooltip2"), My.Resources.az.grid_minor_lines_show_64x64, CType(resources.GetObject("sw_xAxisMinor.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("sw_xAxisMinor.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.sw_xAxisMinor, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("sw_xAxisMinor.SuperTooltip"), resources.GetString("sw_xAxisMinor.SuperTooltip1"), resources.GetString("sw_xAxisMinor.SuperTooltip2"), My.Resources.grid_minor_lines_show_64x64, CType(resources.GetObject("sw_xAxisMinor.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("sw_xAxisMinor.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         Me.sw_xAxisMinor.Value = True
         Me.sw_xAxisMinor.ValueObject = "Y"
         '
@@ -1352,7 +1352,7 @@ Partial Class OriginGridSettingsForm
         Me.sw_xAxisMajor.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
         Me.sw_xAxisMajor.Name = "sw_xAxisMajor"
         Me.sw_xAxisMajor.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.sw_xAxisMajor, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("sw_xAxisMajor.SuperTooltip"), resources.GetString("sw_xAxisMajor.SuperTooltip1"), resources.GetString("sw_xAxisMajor.SuperTooltip2"), My.Resources.az.grid_major_lines_show_64x64, CType(resources.GetObject("sw_xAxisMajor.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("sw_xAxisMajor.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.sw_xAxisMajor, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("sw_xAxisMajor.SuperTooltip"), resources.GetString("sw_xAxisMajor.SuperTooltip1"), resources.GetString("sw_xAxisMajor.SuperTooltip2"), My.Resources.grid_major_lines_show_64x64, CType(resources.GetObject("sw_xAxisMajor.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("sw_xAxisMajor.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         Me.sw_xAxisMajor.Value = True
         Me.sw_xAxisMajor.ValueObject = "Y"
         '
@@ -1444,7 +1444,7 @@ Partial Class OriginGridSettingsForm
         Me.undt_xAxisMajorStep.MinValue = 0.0R
         Me.undt_xAxisMajorStep.Name = "undt_xAxisMajorStep"
         Me.undt_xAxisMajorStep.ShowUpDown = True
-        Me.SuperTooltip1.SetSuperTooltip(Me.undt_xAxisMajorStep, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("undt_xAxisMajorStep.SuperTooltip"), resources.GetString("undt_xAxisMajorStep.SuperTooltip1"), resources.GetString("undt_xAxisMajorStep.SuperTooltip2"), My.Resources.az.grid_major_lines_64x64, CType(resources.GetObject("undt_xAxisMajorStep.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("undt_xAxisMajorStep.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.undt_xAxisMajorStep, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("undt_xAxisMajorStep.SuperTooltip"), resources.GetString("undt_xAxisMajorStep.SuperTooltip1"), resources.GetString("undt_xAxisMajorStep.SuperTooltip2"), My.Resources.grid_major_lines_64x64, CType(resources.GetObject("undt_xAxisMajorStep.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("undt_xAxisMajorStep.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         LengthConverter18.TargetIndex = 3
         Me.undt_xAxisMajorStep.UnitConverter = LengthConverter18
         '
@@ -1491,7 +1491,7 @@ Partial Class OriginGridSettingsForm
         Me.undt_xAxisStepSize.MinValue = 0.0R
         Me.undt_xAxisStepSize.Name = "undt_xAxisStepSize"
         Me.undt_xAxisStepSize.ShowUpDown = True
-        Me.SuperTooltip1.SetSuperTooltip(Me.undt_xAxisStepSize, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("undt_xAxisStepSize.SuperTooltip"), resources.GetString("undt_xAxisStepSize.SuperTooltip1"), resources.GetString("undt_xAxisStepSize.SuperTooltip2"), My.Resources.az.grid_minor_lines_64x64, CType(resources.GetObject("undt_xAxisStepSize.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("undt_xAxisStepSize.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.undt_xAxisStepSize, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("undt_xAxisStepSize.SuperTooltip"), resources.GetString("undt_xAxisStepSize.SuperTooltip1"), resources.GetString("undt_xAxisStepSize.SuperTooltip2"), My.Resources.grid_minor_lines_64x64, CType(resources.GetObject("undt_xAxisStepSize.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("undt_xAxisStepSize.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         LengthConverter19.TargetIndex = 3
         Me.undt_xAxisStepSize.UnitConverter = LengthConverter19
         '
@@ -1508,7 +1508,7 @@ Partial Class OriginGridSettingsForm
         'pb_warning_xAxis
         '
         resources.ApplyResources(Me.pb_warning_xAxis, "pb_warning_xAxis")
-        Me.pb_warning_xAxis.Image = My.Resources.az.info_16x16
+        Me.pb_warning_xAxis.Image = My.Resources.info_16x16
         Me.pb_warning_xAxis.Name = "pb_warning_xAxis"
         Me.SuperTooltip1.SetSuperTooltip(Me.pb_warning_xAxis, CType(resources.GetObject("pb_warning_xAxis.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
         Me.pb_warning_xAxis.TabStop = False
@@ -1532,7 +1532,7 @@ Partial Class OriginGridSettingsForm
         Me.sw_xAxis_automatic.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
         Me.sw_xAxis_automatic.Name = "sw_xAxis_automatic"
         Me.sw_xAxis_automatic.Style = DevComponents.DotNetBar.eDotNetBarStyle.StyleManagerControlled
-        Me.SuperTooltip1.SetSuperTooltip(Me.sw_xAxis_automatic, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("sw_xAxis_automatic.SuperTooltip"), resources.GetString("sw_xAxis_automatic.SuperTooltip1"), resources.GetString("sw_xAxis_automatic.SuperTooltip2"), My.Resources.az.grid_automatic_steps_64x64, CType(resources.GetObject("sw_xAxis_automatic.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("sw_xAxis_automatic.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.sw_xAxis_automatic, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("sw_xAxis_automatic.SuperTooltip"), resources.GetString("sw_xAxis_automatic.SuperTooltip1"), resources.GetString("sw_xAxis_automatic.SuperTooltip2"), My.Resources.grid_automatic_steps_64x64, CType(resources.GetObject("sw_xAxis_automatic.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("sw_xAxis_automatic.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         Me.sw_xAxis_automatic.Value = True
         Me.sw_xAxis_automatic.ValueObject = "Y"
         '

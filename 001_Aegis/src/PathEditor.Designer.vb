@@ -86,25 +86,25 @@ Partial Class PathEditor
         resources.ApplyResources(Me.CopyToClipboardButton, "CopyToClipboardButton")
         Me.CopyToClipboardButton.BeginGroup = True
         Me.CopyToClipboardButton.GlobalItem = False
-        Me.CopyToClipboardButton.Image = My.Resources.RibbonIcons.clipboard_copy_32x32
-        Me.CopyToClipboardButton.ImageSmall = My.Resources.RibbonIcons.clipboard_copy_32x32
+        Me.CopyToClipboardButton.Image = My.Resources.clipboard_copy_32x32
+        Me.CopyToClipboardButton.ImageSmall = My.Resources.clipboard_copy_32x32
         Me.CopyToClipboardButton.ItemAlignment = DevComponents.DotNetBar.eItemAlignment.Far
         Me.CopyToClipboardButton.Name = "CopyToClipboardButton"
         Me.CopyToClipboardButton.SplitButton = True
         Me.CopyToClipboardButton.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.CSVDelimitedButton, Me.CopyTabDelimitedButton})
-        Me.SuperTooltip1.SetSuperTooltip(Me.CopyToClipboardButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("CopyToClipboardButton.SuperTooltip.HeaderText"), resources.GetString("CopyToClipboardButton.SuperTooltip.BodyText"), resources.GetString("CopyToClipboardButton.SuperTooltip.FooterText"), My.Resources.RibbonIcons.clipboard_copy_32x32, CType(resources.GetObject("CopyToClipboardButton.SuperTooltip.CustomImage"), System.Drawing.Image), CType(resources.GetObject("CopyToClipboardButton.SuperTooltip.CustomImageSize"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("CopyToClipboardButton.SuperTooltip.ShowCloseButton"), Boolean), CType(resources.GetObject("CopyToClipboardButton.SuperTooltip.UseFooterIfCustomImage"), Boolean), CType(resources.GetObject("CopyToClipboardButton.SuperTooltip.CustomSize"), System.Drawing.Size)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.CopyToClipboardButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("CopyToClipboardButton.SuperTooltip.HeaderText"), resources.GetString("CopyToClipboardButton.SuperTooltip.BodyText"), resources.GetString("CopyToClipboardButton.SuperTooltip.FooterText"), My.Resources.clipboard_copy_32x32, CType(resources.GetObject("CopyToClipboardButton.SuperTooltip.CustomImage"), System.Drawing.Image), CType(resources.GetObject("CopyToClipboardButton.SuperTooltip.CustomImageSize"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("CopyToClipboardButton.SuperTooltip.ShowCloseButton"), Boolean), CType(resources.GetObject("CopyToClipboardButton.SuperTooltip.UseFooterIfCustomImage"), Boolean), CType(resources.GetObject("CopyToClipboardButton.SuperTooltip.CustomSize"), System.Drawing.Size)))
         '
         'CSVDelimitedButton
         '
         resources.ApplyResources(Me.CSVDelimitedButton, "CSVDelimitedButton")
-        Me.CSVDelimitedButton.Image = My.Resources.RibbonIcons.clipboard_copy_csv_16x16
+        Me.CSVDelimitedButton.Image = My.Resources.clipboard_copy_csv_16x16
         Me.CSVDelimitedButton.Name = "CSVDelimitedButton"
         Me.SuperTooltip1.SetSuperTooltip(Me.CSVDelimitedButton, CType(resources.GetObject("CSVDelimitedButton.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
         '
         'CopyTabDelimitedButton
         '
         resources.ApplyResources(Me.CopyTabDelimitedButton, "CopyTabDelimitedButton")
-        Me.CopyTabDelimitedButton.Image = My.Resources.RibbonIcons.clipboard_copy_tsv_16x16
+        Me.CopyTabDelimitedButton.Image = My.Resources.clipboard_copy_tsv_16x16
         Me.CopyTabDelimitedButton.Name = "CopyTabDelimitedButton"
         Me.SuperTooltip1.SetSuperTooltip(Me.CopyTabDelimitedButton, CType(resources.GetObject("CopyTabDelimitedButton.SuperTooltip"), DevComponents.DotNetBar.SuperTooltipInfo))
         '
@@ -112,24 +112,24 @@ Partial Class PathEditor
         '
         resources.ApplyResources(Me.AddNewVertextButton, "AddNewVertextButton")
         Me.AddNewVertextButton.BeginGroup = True
-        Me.AddNewVertextButton.Image = My.Resources.RibbonIcons.cells_row_add_32x32
+        Me.AddNewVertextButton.Image = My.Resources.cells_row_add_32x32
         Me.AddNewVertextButton.Name = "AddNewVertextButton"
         Me.AddNewVertextButton.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.AddNewVertextButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("AddNewVertextButton.SuperTooltip.HeaderText"), resources.GetString("AddNewVertextButton.SuperTooltip.BodyText"), resources.GetString("AddNewVertextButton.SuperTooltip.FooterText"), My.Resources.RibbonIcons.cells_row_add_32x32, CType(resources.GetObject("AddNewVertextButton.SuperTooltip.CustomImage"), System.Drawing.Image), CType(resources.GetObject("AddNewVertextButton.SuperTooltip.CustomImageSize"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("AddNewVertextButton.SuperTooltip.ShowCloseButton"), Boolean), CType(resources.GetObject("AddNewVertextButton.SuperTooltip.UseFooterIfCustomImage"), Boolean), CType(resources.GetObject("AddNewVertextButton.SuperTooltip.CustomSize"), System.Drawing.Size)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.AddNewVertextButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("AddNewVertextButton.SuperTooltip.HeaderText"), resources.GetString("AddNewVertextButton.SuperTooltip.BodyText"), resources.GetString("AddNewVertextButton.SuperTooltip.FooterText"), My.Resources.cells_row_add_32x32, CType(resources.GetObject("AddNewVertextButton.SuperTooltip.CustomImage"), System.Drawing.Image), CType(resources.GetObject("AddNewVertextButton.SuperTooltip.CustomImageSize"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("AddNewVertextButton.SuperTooltip.ShowCloseButton"), Boolean), CType(resources.GetObject("AddNewVertextButton.SuperTooltip.UseFooterIfCustomImage"), Boolean), CType(resources.GetObject("AddNewVertextButton.SuperTooltip.CustomSize"), System.Drawing.Size)))
         '
         'RemoveSelectedVertexButton
         '
         resources.ApplyResources(Me.RemoveSelectedVertexButton, "RemoveSelectedVertexButton")
-        Me.RemoveSelectedVertexButton.Image = My.Resources.RibbonIcons.cells_row_delete_32x32
+        Me.RemoveSelectedVertexButton.Image = My.Resources.cells_row_delete_32x32
         Me.RemoveSelectedVertexButton.Name = "RemoveSelectedVertexButton"
         Me.RemoveSelectedVertexButton.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.RemoveSelectedVertexButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("RemoveSelectedVertexButton.SuperTooltip.HeaderText"), resources.GetString("RemoveSelectedVertexButton.SuperTooltip.BodyText"), resources.GetString("RemoveSelectedVertexButton.SuperTooltip.FooterText"), My.Resources.RibbonIcons.cells_row_delete_32x32, CType(resources.GetObject("RemoveSelectedVertexButton.SuperTooltip.CustomImage"), System.Drawing.Image), CType(resources.GetObject("RemoveSelectedVertexButton.SuperTooltip.CustomImageSize"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("RemoveSelectedVertexButton.SuperTooltip.ShowCloseButton"), Boolean), CType(resources.GetObject("RemoveSelectedVertexButton.SuperTooltip.UseFooterIfCustomImage"), Boolean), CType(resources.GetObject("RemoveSelectedVertexButton.SuperTooltip.CustomSize"), System.Drawing.Size)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.RemoveSelectedVertexButton, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("RemoveSelectedVertexButton.SuperTooltip.HeaderText"), resources.GetString("RemoveSelectedVertexButton.SuperTooltip.BodyText"), resources.GetString("RemoveSelectedVertexButton.SuperTooltip.FooterText"), My.Resources.cells_row_delete_32x32, CType(resources.GetObject("RemoveSelectedVertexButton.SuperTooltip.CustomImage"), System.Drawing.Image), CType(resources.GetObject("RemoveSelectedVertexButton.SuperTooltip.CustomImageSize"), DevComponents.DotNetBar.eTooltipColor), CType(resources.GetObject("RemoveSelectedVertexButton.SuperTooltip.ShowCloseButton"), Boolean), CType(resources.GetObject("RemoveSelectedVertexButton.SuperTooltip.UseFooterIfCustomImage"), Boolean), CType(resources.GetObject("RemoveSelectedVertexButton.SuperTooltip.CustomSize"), System.Drawing.Size)))
         '
         'btn_extend
         '
         resources.ApplyResources(Me.btn_extend, "btn_extend")
         Me.btn_extend.BeginGroup = True
-        Me.btn_extend.Image = My.Resources.RibbonIcons.extend_polyline_32x32
+        Me.btn_extend.Image = My.Resources.extend_polyline_32x32
         Me.btn_extend.Name = "btn_extend"
         Me.btn_extend.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.btn_ext_start, Me.btn_ext_end, Me.btn_ext_both})
         Me.btn_extend.SubItemsExpandWidth = 14

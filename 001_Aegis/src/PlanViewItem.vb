@@ -784,9 +784,9 @@ Public Class PlanViewItem
 
 #Region "Pivot Options"
 
-    Public Overrides ReadOnly Property Context As calmeZo.Aegis.Base.IReportItem.ItemContext
+    Public Overrides ReadOnly Property Context As IReportItem.ItemContext
         Get
-            Return calmeZo.Aegis.Base.IReportItem.ItemContext.RingSet
+            Return IReportItem.ItemContext.RingSet
         End Get
     End Property
 
@@ -1390,7 +1390,7 @@ Public Class PlanViewItem
         Dim reader As BinaryReader = New BinaryReader(inputStream)
         Dim version As Integer = reader.ReadInt32
         'Check to make sure the object's own version can be read
-        CheckVersion(_versionMapping.RetrieveValueFromSparseDictionary(1000), version, Me.GetType.Name)
+        VersionHelpers.CheckVersion(_versionMapping.RetrieveValueFromSparseDictionary(1000), version, Me.GetType.Name)
 
         ' Most fields go straight into backing fields, so no reslice, renderer update or change
         ' event runs while loading. Fields assigned through properties further down do trigger
@@ -2015,7 +2015,7 @@ Public Class PlanViewItem
     End Sub
 
     Private Sub OnExplosiveIconsChanged() Handles _reportSettings.ExplosiveIconsChanged
-        InvalidateRenderer(NameOf(TextIconSettings.TextIconSets.ExplosiveIcons))
+        InvalidateRenderer(NameOf(SettingsEnumerations.HoleMarkerType.ExplosiveIcons))
     End Sub
 
     Protected Overrides ReadOnly Property WireframeRenderSettings As WireframeRenderSettings

@@ -45,6 +45,33 @@ Public Class Preferences
 #End Region
 
     ''' <summary>
+    ''' The program's preferences: theme (presets and properties), units of the active project, language and the
+    ''' default data folder. Theme, project and VRD changes apply at once and are given back by Cancel.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        btnVRDDelta = _global.VrdDelta
+        temp_active_project = _global.ActiveProject
+        temp_theme = _global.Theme.Clone()
+        selectedLanguage = Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName
+        themePropertyGrid.SelectedObject = _global.Theme
+        metricRadioButton.Checked = _global.ActiveProject.Metric
+        imperialRadioButton.Checked = Not _global.ActiveProject.Metric
+        enRadioButton.Checked = selectedLanguage = "en"
+        esRadioButton.Checked = selectedLanguage = "es"
+        ruRadioButton.Checked = selectedLanguage = "ru"
+        zhRadioButton.Checked = selectedLanguage = "zh"
+        set_default_path_button()
+        AddHandler metricRadioButton.CheckedChanged, AddressOf metricRadioButton_CheckedChanged
+        AddHandler imperialRadioButton.CheckedChanged, AddressOf imperialRadioButton_CheckedChanged
+        AddHandler enRadioButton.CheckedChanged, AddressOf enRadioButton_CheckedChanged
+        AddHandler esRadioButton.CheckedChanged, AddressOf esRadioButton_CheckedChanged
+        AddHandler ruRadioButton.CheckedChanged, AddressOf ruRadioButton_CheckedChanged
+        AddHandler zhRadioButton.CheckedChanged, AddressOf zhRadioButton_CheckedChanged
+    End Sub
+
+    ''' <summary>
     ''' Runs as soon as a language radio button is checked, not on OK. It writes the preference file
     ''' immediately, which is why Cancel calls it again with the earlier language. A code not in
     ''' AvailableLocalizations does nothing, so no file is written and the label is not shown.
@@ -174,7 +201,7 @@ Public Class Preferences
     End Property
     Dim _GradientEndColor As Color
 
-    Private Sub ApplyGradientSizeChange(ByVal control As TabControl, ByVal DefaultGradientStartColor As Color, DefaultGradientEndColor As Color, ByVal maxHeight As Integer)
+    Private Sub ApplyGradientSizeChange(ByVal control As System.Windows.Forms.TabControl, ByVal DefaultGradientStartColor As Color, DefaultGradientEndColor As Color, ByVal maxHeight As Integer)
 
         ' Example: a tab control ending at y = 300 in a 400-pixel-high panel gives a ratio of 0.75
         ' for the interpolation.
@@ -230,12 +257,12 @@ Public Class Preferences
                 End If
             End Try
             ' Runs whether the save succeeded or the user cancelled the retry.
-            Common.ProjectConstants.ValidateAndSetupRootFolder()
+            ProjectConstants.ValidateAndSetupRootFolder()
         End If
     End Sub
 
     Private Sub set_default_path_button()
-        DefaultFolderLocationTextbox.Text = Common.ProjectConstants.DefaultRootFolder
+        DefaultFolderLocationTextbox.Text = ProjectConstants.DefaultRootFolder
     End Sub
     '############################
     Private Sub btn_Import_Surpac_Settings(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LaunchSurpacOptionsLabel.Click

@@ -5,6 +5,11 @@ Public Class PrimerComboCellEditorItem
 #End Region
 
     Public ReadOnly Property PrimerFacade As PrimerComboCellEditorPrimerFacade
+
+    ''' <summary>An entry of the primer list: the primer behind its facade.</summary>
+    Public Sub New(ByVal primer As UUBase.Common.Core.Primer)
+        _PrimerFacade = New PrimerComboCellEditorPrimerFacade(primer)
+    End Sub
 #Region "Persistent Constants"
     Public Const PI_NAME = "Name"
 #End Region

@@ -1,6 +1,10 @@
 Public Class PrimerComboCellEditorPrimerFacade
 
     Public ReadOnly Property Primer As UUBase.Common.Core.Primer
+
+    Public Sub New(ByVal primer As UUBase.Common.Core.Primer)
+        _Primer = primer
+    End Sub
     Public ReadOnly Property DatabaseID As String
         Get
             Return If(Primer?.PrimerID.ToString, String.Empty)

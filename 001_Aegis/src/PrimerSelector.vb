@@ -28,7 +28,7 @@ Public Class PrimerSelector
     End Sub
 
     Private Sub PrimerComboBoxOnSelectedIndexChanged(sender As Object, e As EventArgs)
-        btn_ok.Enabled = cbo_primer.SelectedIndex <> cbo_primer.EmptyIndex
+        btn_ok.Enabled = cbo_primer.SelectedPrimer IsNot Nothing
     End Sub
 
     Private Sub PrimerSelector_FormClosing(sender As Object, e As EventArgs) Handles Me.FormClosing

@@ -20,6 +20,12 @@ Public Class PrimingPointBindingRowComparer
 	Dim depthOrder, directionOrder As Order
 	Dim angleOrder As CircularOrder
 
+	Public Sub New(ByVal angleOrder As CircularOrder, ByVal directionOrder As Order, ByVal depthOrder As Order)
+		Me.angleOrder = angleOrder
+		Me.directionOrder = directionOrder
+		Me.depthOrder = depthOrder
+	End Sub
+
 
 	Public Function Compare(p1 As PrimingPointGridBindingRow, p2 As PrimingPointGridBindingRow) As Integer Implements System.Collections.Generic.IComparer(Of PrimingPointGridBindingRow).Compare
 

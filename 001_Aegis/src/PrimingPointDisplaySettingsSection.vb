@@ -4,6 +4,7 @@ Public Class PrimingPointDisplaySettingsSection
 
     Public Sub New(global_settings As GlobalSettings, settings As RingViewPrimingPointDisplaySettings)
         MyBase.New(global_settings, settings)
+        InitializeComponent()
         aliasSettings = settings
         Bind()
         AddHandler aliasSettings.PropertyChanged, AddressOf ProjectSetttingChanged

@@ -63,7 +63,7 @@ Partial Class PrimingPointGrid
         'btn_settings
         '
         Me.btn_settings.AutoExpandOnClick = True
-        Me.btn_settings.Image = Global.Aegis.My.Resources.art.settings_options_16x16
+        Me.btn_settings.Image = Global.Aegis.My.Resources.settings_options_16x16
         Me.btn_settings.Name = "btn_settings"
         Me.btn_settings.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.btn_trailing_zeros, Me.lbl_units, Me.btn_units_metric, Me.btn_units_imperial, Me.btn_units_project, Me.btn_units_columns, Me.lbl_table_settings, Me.btn_more_options})
         resources.ApplyResources(Me.btn_settings, "btn_settings")
@@ -125,61 +125,61 @@ Partial Class PrimingPointGrid
         '
         'btn_more_options
         '
-        Me.btn_more_options.Image = Global.Aegis.My.Resources.art.settings_options_16x16
+        Me.btn_more_options.Image = Global.Aegis.My.Resources.settings_options_16x16
         Me.btn_more_options.Name = "btn_more_options"
         resources.ApplyResources(Me.btn_more_options, "btn_more_options")
         '
         'btn_copy
         '
         Me.btn_copy.BeginGroup = True
-        Me.btn_copy.Image = Global.Aegis.My.Resources.art.clipboard_copy
+        Me.btn_copy.Image = Global.Aegis.My.Resources.clipboard_copy
         Me.btn_copy.Name = "btn_copy"
         Me.btn_copy.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.btn_copy_excel, Me.btn_copy_csv})
         resources.ApplyResources(Me.btn_copy, "btn_copy")
         '
         'btn_copy_excel
         '
-        Me.btn_copy_excel.Image = Global.Aegis.My.Resources.art.clipboard_copy_tsv_16x16
+        Me.btn_copy_excel.Image = Global.Aegis.My.Resources.clipboard_copy_tsv_16x16
         Me.btn_copy_excel.Name = "btn_copy_excel"
         resources.ApplyResources(Me.btn_copy_excel, "btn_copy_excel")
         '
         'btn_copy_csv
         '
         Me.btn_copy_csv.BeginGroup = True
-        Me.btn_copy_csv.Image = Global.Aegis.My.Resources.art.clipboard_copy_csv_16x16
+        Me.btn_copy_csv.Image = Global.Aegis.My.Resources.clipboard_copy_csv_16x16
         Me.btn_copy_csv.Name = "btn_copy_csv"
         resources.ApplyResources(Me.btn_copy_csv, "btn_copy_csv")
         '
         'btn_increase_digits
         '
         Me.btn_increase_digits.BeginGroup = True
-        Me.btn_increase_digits.Image = Global.Aegis.My.Resources.art.decimal_increase_16x16
+        Me.btn_increase_digits.Image = Global.Aegis.My.Resources.decimal_increase_16x16
         Me.btn_increase_digits.Name = "btn_increase_digits"
         resources.ApplyResources(Me.btn_increase_digits, "btn_increase_digits")
         '
         'btn_decrease_digits
         '
-        Me.btn_decrease_digits.Image = Global.Aegis.My.Resources.art.decimal_decrease_16x16
+        Me.btn_decrease_digits.Image = Global.Aegis.My.Resources.decimal_decrease_16x16
         Me.btn_decrease_digits.Name = "btn_decrease_digits"
         resources.ApplyResources(Me.btn_decrease_digits, "btn_decrease_digits")
         '
         'btn_primer_database
         '
-        Me.btn_primer_database.Image = Global.Aegis.My.Resources.art.primer_database_open_16x16
+        Me.btn_primer_database.Image = Global.Aegis.My.Resources.primer_database_open_16x16
         Me.btn_primer_database.Name = "btn_primer_database"
         resources.ApplyResources(Me.btn_primer_database, "btn_primer_database")
         '
         'btn_detonator_database
         '
         Me.btn_detonator_database.BeginGroup = True
-        Me.btn_detonator_database.Image = Global.Aegis.My.Resources.art.detonator_database_open_16x16
+        Me.btn_detonator_database.Image = Global.Aegis.My.Resources.detonator_database_open_16x16
         Me.btn_detonator_database.Name = "btn_detonator_database"
         resources.ApplyResources(Me.btn_detonator_database, "btn_detonator_database")
         '
         'btn_help
         '
         Me.btn_help.BeginGroup = True
-        Me.btn_help.Image = Global.Aegis.My.Resources.art.help_16x16
+        Me.btn_help.Image = Global.Aegis.My.Resources.help_16x16
         Me.btn_help.Name = "btn_help"
         resources.ApplyResources(Me.btn_help, "btn_help")
         '
@@ -191,7 +191,7 @@ Partial Class PrimingPointGrid
         Me.grid_priming_points.isProjectMetric = True
         Me.grid_priming_points.LicenseKey = "<DOTNETBAR-LICENSE-KEY>"
         Me.grid_priming_points.Name = "grid_priming_points"
-        Me.grid_priming_points.Units = CalteNor.AwesomeGridEnumerations.GridUnits.ProjectUnit
+        Me.grid_priming_points.Units = CalteNor.AwesomeGridEnumerations.GridUnits.Project
         '
         'cmb_main_context_menu
         '

@@ -323,7 +323,7 @@ Public Class PrimingPointGrid
 	''' </summary>
 	''' <remarks></remarks>
 	Private Sub CopyPressedHandler(sender As Object, e As EventArgs)
-		grid_priming_points.PrimaryGrid.CopyCellsToClipboard(ControlChars.Tab)
+		CalteNor.DotNetBarExtensions.CopyCellsToClipboard(grid_priming_points.PrimaryGrid, ControlChars.Tab)
 	End Sub
 
 	''' <summary>
@@ -437,7 +437,7 @@ Public Class PrimingPointGrid
 	Private Sub CopyExcel(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_copy_csv.Click
 		' A semicolon separates the fields. The True argument is passed the same way as in the
 		' tab-separated copy.
-		Dim copied_cells As String = grid_priming_points.PrimaryGrid.CopyCellsToString(True, ";"c)
+		Dim copied_cells As String = CalteNor.DotNetBarExtensions.CopyCellsToString(grid_priming_points.PrimaryGrid, True, ";"c)
 		My.Computer.Clipboard.SetText(copied_cells)
 	End Sub
 
@@ -450,7 +450,7 @@ Public Class PrimingPointGrid
 	Private Sub CopyTSV(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_copy.Click, btn_copy_excel.Click
 		' Clicking the parent copy button itself also copies tab-separated text, the same as its
 		' Excel sub-item.
-		Dim copied_cells As String = grid_priming_points.PrimaryGrid.CopyCellsToString(True, ControlChars.Tab)
+		Dim copied_cells As String = CalteNor.DotNetBarExtensions.CopyCellsToString(grid_priming_points.PrimaryGrid, True, ControlChars.Tab)
 		My.Computer.Clipboard.SetText(copied_cells)
 	End Sub
 
@@ -613,7 +613,7 @@ Public Class PrimingPointGrid
 		col_delay_number.Visible = viewmodel.Settings.DelayNumberColumnSettings.Visible
 		col_position.DisplayTrailingZeros = viewmodel.Settings.PrimingPointPositionColumnSettings.DisplayTrailingZeros
 		col_position.DisplayedDigits = viewmodel.Settings.PrimingPointPositionColumnSettings.Digits
-		col_position.ColumnSpecificUnit = viewmodel.Settings.PrimingPointPositionColumnSettings.Unit
+		col_position.DisplayUnit = viewmodel.Settings.PrimingPointPositionColumnSettings.Unit
 	End Sub
 #End Region
 End Class

@@ -25,6 +25,15 @@ Public Class PrimingPointGridBindingRow
     Public ReadOnly Property AssociatedRingEntity As RingEntity
 #End Region
 
+    Public Sub New(primingPoint As PrimingPoint, charge As Charge, hole As Hole, ringEntity As RingEntity, slot As Slot)
+        _AssociatedPrimingPoint = primingPoint
+        _AssociatedCharge = charge
+        _AssociatedHole = hole
+        _AssociatedRingEntity = ringEntity
+        _AssociatedSlot = slot
+        UpdateRowProperties()
+    End Sub
+
 #Region "Property Notifications"
 
 #Region "Notify Parent Methods and Events"

@@ -22,6 +22,32 @@ Public Class PrimingPointGridContextMenu
 
   Public Property AllowEdit As Boolean
 
+  ''' <summary>
+  ''' The priming points table's menu: copy, the edits (delete, delay, delay number, detonator,
+  ''' primer, position) and the views of the selected detonator and primer.
+  ''' </summary>
+  Public Sub New(allowEdit As Boolean)
+    Me.AllowEdit = allowEdit
+    _copy = MenuEntry(My.Resources.UI_Strings.str_Copy, AddressOf RaiseCopyPressed)
+    _updateLabel = New DevComponents.DotNetBar.LabelItem(String.Empty, My.Resources.UI_Strings.str_Update) With {.BeginGroup = True, .FontBold = True}
+    _delete = MenuEntry(My.Resources.UI_Strings.str_Delete, AddressOf RaiseDeletePressed)
+    _updateDelay = MenuEntry(My.Resources.UI_Strings.str_Delay, AddressOf RaiseUpdateDelayPressed)
+    _updateDelayNumber = MenuEntry(My.Resources.UI_Strings.str_Delay_Number, AddressOf RaiseUpdateDelayNumberPressed)
+    _updateDetonator = MenuEntry(My.Resources.UI_Strings.str_Detonator1, AddressOf RaiseUpdateDetonatorPressed)
+    _updatePrimer = MenuEntry(My.Resources.UI_Strings.str_Primer, AddressOf RaiseUpdatePrimerPressed)
+    _updatePosition = MenuEntry(My.Resources.UI_Strings.str_Position, AddressOf RaiseUpdatePositionPressed)
+    _viewLabel = New DevComponents.DotNetBar.LabelItem(String.Empty, My.Resources.UI_Strings.str_View) With {.BeginGroup = True, .FontBold = True}
+    _viewDetonator = MenuEntry(My.Resources.UI_Strings.str_Detonator1, AddressOf RaiseViewSelectedDetonatorPressed)
+    _viewPrimer = MenuEntry(My.Resources.UI_Strings.str_Primer, AddressOf RaiseViewSelectedPrimerPressed)
+    SubItems.AddRange({_copy, _updateLabel, _delete, _updateDelay, _updateDelayNumber, _updateDetonator, _updatePrimer, _updatePosition, _viewLabel, _viewDetonator, _viewPrimer})
+  End Sub
+
+  Private Shared Function MenuEntry(text As String, handler As EventHandler) As DevComponents.DotNetBar.ButtonItem
+    Dim entry As New DevComponents.DotNetBar.ButtonItem(String.Empty, text)
+    AddHandler entry.Click, handler
+    Return entry
+  End Function
+
 
   ''' <summary>
   ''' View items must be set before Popup, which may return without showing the menu.
@@ -43,9 +69,7 @@ Public Class PrimingPointGridContextMenu
   End Sub
 
   Public Overrides Sub Popup(p As Point, grid_panel As DevComponents.DotNetBar.SuperGrid.GridPanel)
-    ' The menu opens only when this bit is set and a grid panel is given. Otherwise nothing is
-    ' shown.
-    If Power.GetBit(1036) Then
+    ' The menu opens only when a grid panel is given.
       If Not grid_panel Is Nothing Then
         Dim groupEnabled As Boolean = True
         Dim singlePrimer As Boolean = True
@@ -117,7 +141,6 @@ Public Class PrimingPointGridContextMenu
 
         MyBase.Popup(p)
       End If
-    End If
   End Sub
 
   ''' <summary>

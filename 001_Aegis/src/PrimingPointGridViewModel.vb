@@ -254,7 +254,7 @@ Public Class PrimingPointGridViewModel
         If re IsNot Nothing AndAlso _primingPointProject IsNot Nothing Then
             Select Case Settings.DisplayMode
                 Case PrimingPointsGridSettings.PrimingPointGridDisplayMode.SelectedHole
-                    Dim theHole As Hole = _primingPointProject(True)
+                    Dim theHole As Hole = _primingPointProject.ActiveHole(True)
                     ' In SelectedHole mode, the hole of the active charge is used when no hole is
                     ' active.
                     If theHole Is Nothing AndAlso _primingPointProject.ActiveCharge(True) IsNot Nothing Then
@@ -466,7 +466,7 @@ Public Class PrimingPointGridViewModel
 
         ' The circular direction follows the theme setting, and both axial orders run toe to
         ' collar.
-        Dim sort = If(_settings.Theme.SortHoleListingsTableCW, PrimingPointBindingRowComparer.CircularOrder.CW, PrimingPointBindingRowComparer.CircularOrder.CCW)
+        Dim sort = If(_settings.Theme.SortHoleListingsTableCW, PrimingPointBindingRowComparer.CircularOrder.Clockwise, PrimingPointBindingRowComparer.CircularOrder.CounterClockwise)
         Dim comparer As New PrimingPointBindingRowComparer(sort,
                                                               PrimingPointBindingRowComparer.Order.ToeToCollar,
                                                               PrimingPointBindingRowComparer.Order.ToeToCollar)

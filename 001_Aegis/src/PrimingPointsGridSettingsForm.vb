@@ -11,6 +11,15 @@ Public Class PrimingPointsGridSettingsForm
     ''' </summary>
     Private _settings As PrimingPointsGridSettings
 
+    ''' <summary>The options window of the priming points table, on the table's own settings.</summary>
+    Public Sub New(ByVal global_settings As GlobalSettings, ByVal settings As PrimingPointsGridSettings)
+        MyBase.New(global_settings)
+        InitializeComponent()
+        _settings = settings
+        _subSections.Add(New PrimingPointsGridSettingsSection(global_settings, settings))
+        AddControls()
+    End Sub
+
     'settings button handlers
     Private Sub DeleteDefaultSettingsButtonClicked(ByVal sender As Object, ByVal e As EventArgs) Handles btn_delete_default_settings.Click
         If Not _global Is Nothing AndAlso Not _settings Is Nothing Then

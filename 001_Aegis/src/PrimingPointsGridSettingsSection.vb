@@ -8,7 +8,17 @@ Public Class PrimingPointsGridSettingsSection
     Private m_primingPointGridSettings As PrimingPointsGridSettings
     Private m_viewModel As PrimingPointsGridSettingsSectionViewModel
 
-    Public Overrides Function GetHelpId() As Aegis.TopicIds.HelpTopicIds
+    ''' <summary>The priming points table's page of the options: units, rows shown, the prompt, and its columns.</summary>
+    Public Sub New(ByVal global_settings As GlobalSettings, ByVal settings As PrimingPointsGridSettings)
+        MyBase.New(global_settings, settings)
+        InitializeComponent()
+        m_primingPointGridSettings = settings
+        m_viewModel = New PrimingPointsGridSettingsSectionViewModel(settings)
+        InitializeGridSettings()
+        AddHandler settings.PropertyChanged, AddressOf HandlePropertyChanged
+    End Sub
+
+    Public Overrides Function GetHelpId() As TopicIds.HelpTopicIds
         Return TopicIds.HelpTopicIds.IDH_TOPIC_CHARGE_GRID_SETTINGS
     End Function
 
@@ -39,8 +49,8 @@ Public Class PrimingPointsGridSettingsSection
 
         ' m_primingPointGridSettings must be set before this runs, because the sub-page and all
         ' three controls read it.
-        Me.cbo_units.Initialize(GetType(EnumLengthUnitSystem), m_primingPointGridSettings.Units, 0)
-        Me.cbo_row_mode.Initialize(GetType(EnumChargeGridMode), m_primingPointGridSettings.DisplayMode, 0)
+        Me.cbo_units.Initialize(GetType(CalteNor.AwesomeGridEnumerations.GridUnits), m_primingPointGridSettings.Units, 0)
+        Me.cbo_row_mode.Initialize(GetType(PrimingPointsGridSettings.PrimingPointGridDisplayMode), m_primingPointGridSettings.DisplayMode, 0)
         Me.chk_prompt_to_keep_manual_edits.Checked = m_primingPointGridSettings.PromptToKeepManualEdits
 
     End Sub
@@ -63,11 +73,11 @@ Public Class PrimingPointsGridSettingsSection
     ''' </summary>
     Private Sub HandlePropertyChanged(ByVal a As System.Object, ByVal b As System.ComponentModel.PropertyChangedEventArgs)
         Select Case (b.PropertyName)
-            Case UiNames.PrimingPointsGridSettings.UnitsToDisplay
+            Case NameOf(PrimingPointsGridSettings.Units)
                 Me.cbo_units.SelectedIndex = m_primingPointGridSettings.Units
-            Case UiNames.PrimingPointsGridSettings.DisplayMode
+            Case NameOf(PrimingPointsGridSettings.DisplayMode)
                 Me.cbo_row_mode.SelectedIndex = m_primingPointGridSettings.DisplayMode
-            Case UiNames.PrimingPointsGridSettings.DiscardChangesPrompt
+            Case NameOf(PrimingPointsGridSettings.PromptToKeepManualEdits)
                 Me.chk_prompt_to_keep_manual_edits.Checked = m_primingPointGridSettings.PromptToKeepManualEdits
         End Select
 

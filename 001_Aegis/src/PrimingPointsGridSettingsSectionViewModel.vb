@@ -5,6 +5,10 @@ Public Class PrimingPointsGridSettingsSectionViewModel
 
     Private mSettings As PrimingPointsGridSettings
 
+    Public Sub New(ByVal settings As PrimingPointsGridSettings)
+        mSettings = settings
+    End Sub
+
     Public Sub UpdateUnitsToDisplay(units As Integer)
         If mSettings Is Nothing Then Return
         ' The integer is cast directly, so it must equal a GridUnits member value.

@@ -111,7 +111,7 @@ Public Class PrimingRuleGridController
                 Else
                     ' AndAlso binds tighter than OrElse. Meters are used for a Metric display,
                     ' or for native units on a metric project. Every other case gets feet.
-                    element.Unit = If(IsProjectMetric AndAlso DisplaySettings.Units = AwesomeGridEnumerations.GridUnits.NativeProjectUnit OrElse
+                    element.Unit = If(IsProjectMetric AndAlso DisplaySettings.Units = AwesomeGridEnumerations.GridUnits.Project OrElse
                                           DisplaySettings.Units = AwesomeGridEnumerations.GridUnits.Metric,
                                       UUBase.Common.Math.Units.Length.Unit.Meter,
                                       UUBase.Common.Math.Units.Length.Unit.Feet)

@@ -321,4 +321,22 @@ Public NotInheritable Class ProjectConstants
     End Property
 
 
+    ''' <summary>The folder the settings backups are kept in.</summary>
+    Public Shared ReadOnly Property SettingsBackupFolderName As String
+        Get
+            Return Path.Combine(RoamingCalmeZoAegisFolderPath, "SettingsBackups")
+        End Get
+    End Property
+
+    ''' <summary>The folder the recovery copies of projects are saved in.</summary>
+    Public Shared ReadOnly Property DefaultRecoveryFolderPath As String
+        Get
+            Return Path.Combine(RoamingCalmeZoAegisFolderPath, "Recovery")
+        End Get
+    End Property
+
+    ''' <summary>The maker's web site and knowledge base, opened in the default browser.</summary>
+    Public Const calmeZoWebsite As String = "https://www.calmezo.com"
+    Public Const calmeZoKnowledgeBase As String = "https://www.calmezo.com/knowledgebase"
+
 End Class

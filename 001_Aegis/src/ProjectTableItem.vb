@@ -5,14 +5,14 @@ Public Class ProjectTableItem
     Inherits CustomTableItem
 
     <Editor(GetType(PerScenarioTableHeader.CollectionEditor), GetType(System.Drawing.Design.UITypeEditor))>
-    Public ReadOnly Property Columns As Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of TableHeader)
+    Public ReadOnly Property Columns As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of TableHeader)
         Get
             Return _headers
         End Get
     End Property
 
     Public Overrides Sub LaunchEditor()
-        Dim editor As Drawing.Design.UITypeEditor = CType(TypeDescriptor.GetEditor(GetType(Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of PerScenarioTableHeader)), GetType(Drawing.Design.UITypeEditor)), Drawing.Design.UITypeEditor)
+        Dim editor As Drawing.Design.UITypeEditor = CType(TypeDescriptor.GetEditor(GetType(UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of PerScenarioTableHeader)), GetType(Drawing.Design.UITypeEditor)), Drawing.Design.UITypeEditor)
         Dim p As New RuntimeServiceProvider
         ' The return value of EditValue is discarded, so only in-place changes to _headers last.
         editor.EditValue(p, p, _headers)

@@ -12,6 +12,17 @@ Public Class PropertyReflector
 
     Public Overridable Property Description As String
 
+    ''' <summary>
+    ''' A row of the viewer: the property named here is read from the viewer's bound item, which
+    ''' the reflector takes up each time the viewer's BoundItem changes.
+    ''' </summary>
+    Public Sub New(ByVal viewer As PropertyViewer, ByVal propertyName As String, ByVal description As String)
+        _propertyViewer = viewer
+        _propertyName = propertyName
+        Me.Description = description
+        If viewer IsNot Nothing Then AddHandler viewer.PropertyChanged, AddressOf handleViewerPropertyChanged
+    End Sub
+
     Public ReadOnly Property PropertyValue As Object
         Get
             Return Me.getBoundProperty

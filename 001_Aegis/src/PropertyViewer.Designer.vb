@@ -38,7 +38,7 @@ Partial Class PropertyViewer
         Me.GridControl1.DefaultRowHeight = 0
         Me.GridControl1.DisplayBaseUnits = False
         Me.GridControl1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.GridControl1.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.VerticalGridLines
+        Me.GridControl1.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.VerticalOnly
         Me.GridControl1.GridTitle = Nothing
         Me.GridControl1.HScrollOffset = 0
         Me.GridControl1.InitialActiveRow =

@@ -46,7 +46,7 @@ Public Class PropertyViewer
             If value <> _displayBaseUnits Then
                 _displayBaseUnits = value
                 RaiseEvent PropertyChanged(Me, _
-                    New PropertyChangedEventArgs(IBaseOrTargetUnitProperties.DISPLAYBASEUNITS_PROPERTY_NAME))
+                    New PropertyChangedEventArgs(NameOf(IBaseOrTargetUnit.DisplayBaseUnits)))
             End If
         End Set
     End Property
@@ -69,9 +69,18 @@ Public Class PropertyViewer
                 Exit Property
             End If
             RaiseEvent PropertyChanged(Me, _
-                  New PropertyChangedEventArgs(IPropertyObserver.BOUNDITEM_PROPERTY_NAME))
+                  New PropertyChangedEventArgs(NameOf(BoundItem)))
         End Set
     End Property
+#End Region
+
+#Region " Sub New "
+    Public Sub New()
+        InitializeComponent()
+        _Properties = New PropertyList(Me)
+        ' Each row of the grid is one reflector: its description and the bound item's value.
+        GridControl1.DataSource = _Properties
+    End Sub
 #End Region
 
 #Region " Events "
@@ -95,6 +104,10 @@ Public Class PropertyViewer
         Private _parent As PropertyViewer
 
 #End Region
+
+        Public Sub New(parent As PropertyViewer)
+            _parent = parent
+        End Sub
 
         Public Overloads Sub Add(ByVal propertyName As String, _
                                  ByVal description As String)
@@ -152,7 +165,7 @@ Public Class PropertyViewer
 
         If e.Button = MouseButtons.Right Then
 
-            Dim els As SuperGridSelectedElementCollection = GridControl1.SelectedElements
+            Dim els As List(Of Object) = GridControl1.SelectedElements
             ' Items(0) is the PropertyViewerContextMenu added by the designer.
             Dim _cmi As ButtonItem = DirectCast(ContextMenuBar1.Items(0), ButtonItem)
 
@@ -246,6 +259,16 @@ Partial Public Class UnitPropertyReflector
         ' Without a rounding provider, getDoubleString prints values with Double.ToString.
         Me.New(viewer, propertyName, propertyDescription, converter, Nothing)
     End Sub
+
+    Public Sub New(ByVal viewer As PropertyViewer, _
+                   ByVal propertyName As String, _
+                   ByVal propertyDescription As String, _
+                   ByVal converter As UnitConverter, _
+                   ByVal roundingProvider As Rounding)
+        MyBase.New(viewer, propertyName, propertyDescription)
+        _unitConverter = converter
+        _roundingProvider = roundingProvider
+    End Sub
 #End Region
 
 #Region " PropertyChanged "
@@ -257,8 +280,8 @@ Partial Public Class UnitPropertyReflector
         ' because the unit suffix depends on it.
         MyBase.handleViewerPropertyChanged(s, e)
 
-        If e.PropertyName.Equals(IBaseOrTargetUnitProperties.DISPLAYBASEUNITS_PROPERTY_NAME) Then
-            OnPropertyChanged(IDescriptionProperties.DESCRIPTION_PROPERTY_NAME)
+        If e.PropertyName.Equals(NameOf(IBaseOrTargetUnit.DisplayBaseUnits)) Then
+            OnPropertyChanged(NameOf(Description))
         End If
 
     End Sub

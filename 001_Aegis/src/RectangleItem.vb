@@ -3,6 +3,16 @@ Imports calmeZo.Utilities.Serialization.Binary
 Public Class RectangleItem
     Inherits BorderReportItem
 
+    Public Sub New()
+        _backgroundColor = Color.Transparent
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As System.IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
     Public Const BACKGROUND_COLOR_PROPERTY_IDENTIFIER = "BackgroundColor"
     Protected _backgroundColor As System.Drawing.Color
     Public Property BackgroundColor As System.Drawing.Color
@@ -77,7 +87,7 @@ Public Class RectangleItem
         Else
             ' Any version other than 1 is rejected, so a newer file fails here rather than being
             ' misread.
-            Throw New Exception(txtMalformedReportFileSection)
+            Throw New Exception(My.Resources.UI_Strings.txtMalformedReportFileSection)
         End If
     End Sub
 

@@ -5,14 +5,14 @@ Public Class ReferenceLineCoordinateTableItem_DEPRECATED
     Inherits CustomTableWithTotalsItem
 
     <Editor(GetType(PerReferenceLineCoordinateTableHeader_DEPRECATED.CollectionEditor), GetType(System.Drawing.Design.UITypeEditor))>
-    Public ReadOnly Property Columns As Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of TableHeader)
+    Public ReadOnly Property Columns As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of TableHeader)
         Get
             Return _headers
         End Get
     End Property
 
     Public Overrides Sub LaunchEditor()
-        Dim editor As Drawing.Design.UITypeEditor = CType(TypeDescriptor.GetEditor(GetType(Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of PerReferenceLineCoordinateTableHeader_DEPRECATED)), GetType(Drawing.Design.UITypeEditor)), Drawing.Design.UITypeEditor)
+        Dim editor As Drawing.Design.UITypeEditor = CType(TypeDescriptor.GetEditor(GetType(UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of PerReferenceLineCoordinateTableHeader_DEPRECATED)), GetType(Drawing.Design.UITypeEditor)), Drawing.Design.UITypeEditor)
         Dim p As New RuntimeServiceProvider
         editor.EditValue(p, p, _headers)
     End Sub

@@ -248,7 +248,8 @@ Partial Public Class RelativeHolesPositions
                 Dim slotCenter As Point3 = re.Ring.Slot.Coordinates.project(re.Ring.Slot.GetAverageCollarCoordinate())
                 For Each slotHole As Hole In parentSlot.Holes
                     Dim slotHolePoint As Point3 = re.Ring.Slot.Coordinates.project(slotHole.Collar)
-                    Dim slotHoleOffset = plane.project(slotHolePoint - slotCenter)
+                    ' The offset projected on the plane: the difference of the two points' projections.
+                    Dim slotHoleOffset As Vector3 = plane.project(slotHolePoint) - plane.project(slotCenter)
                     Dim newPosition As Point3 = plane.project(slotHole.Collar) + slotHoleOffset + offset
                     Dim slotScreenHole As ScreenHole = Me.Get_RelHoleAfterNewShape(slotHole, newPosition, plane, vp, CSng(settings.HoleScale), CSng(settings.SlotHoleScale), True)
                     ' Dictionary.Add throws if a hole already has an entry.
@@ -625,6 +626,22 @@ Partial Public Class RelativeHolesPositions
         Private _slot As Slot
         Private _slotHoles As Hole()
 
+        ''' <summary>
+        ''' The slot as a hole along its centre line (average collar to average toe), as wide as the
+        ''' farthest of its holes' collars from its average collar.
+        ''' </summary>
+        Public Sub New(slot As Slot)
+            MyBase.New(slot.Id, New Polyline({slot.GetAverageCollarCoordinate(), slot.GetAverageToeCoordinate()}), SlotRadius(slot))
+            _slot = slot
+            _slotHoles = slot.Holes.ToArray()
+        End Sub
+
+        Private Shared Function SlotRadius(slot As Slot) As Double
+            Dim centre As Point3 = slot.GetAverageCollarCoordinate()
+            If centre Is Nothing OrElse slot.Holes.Count = 0 Then Return 0
+            Return slot.Holes.Max(Function(h) Point3.distanceBetween(centre, h.Collar))
+        End Function
+
         Public ReadOnly Property Slot As Slot
             Get
                 Return _slot
@@ -658,6 +675,11 @@ Partial Public Class RelativeHolesPositions
         Public relHole As Hole
 
         Public holePos3DModel As Point3
+
+        Public Sub New(relHole As Hole, holePos3DModel As Point3)
+            Me.relHole = relHole
+            Me.holePos3DModel = holePos3DModel
+        End Sub
     End Class
 
 End Class

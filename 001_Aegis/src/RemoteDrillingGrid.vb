@@ -118,7 +118,7 @@ Public Class RemoteDrillingGrid
         SuperGridControl1.PrimaryGrid.Columns.Add(colWireframe)
         SuperGridControl1.PrimaryGrid.Columns.Add(colDistance)
         ' Rows start sorted by wireframe name, ascending.
-        SuperGridControl1.PrimaryGrid.AddSort(New GridColumn() {colWireframe}, DevComponents.DotNetBar.SuperGrid.SortDirection.Ascending)
+        SuperGridControl1.PrimaryGrid.AddSort(colWireframe, DevComponents.DotNetBar.SuperGrid.SortDirection.Ascending)
     End Sub
 
     Public Event SettingsButtonPressed(ByVal sender As Object)
@@ -132,12 +132,12 @@ Public Class RemoteDrillingGrid
     ''' </summary>
     Private Sub btn_decrease_digits_Click(sender As Object, e As EventArgs) Handles btn_decrease_digits.Click
         Controller.DecreaseDecimalDigits()
-        Me.ChangeNumberOfDecimals(Controller.NumDecimalDigits)
+        ControlExtensions.ChangeNumberOfDecimals(Me, Controller.NumDecimalDigits)
     End Sub
 
     Private Sub btn_increase_digits_Click(sender As Object, e As EventArgs) Handles btn_increase_digits.Click
         Controller.IncreaseDecimalDigits()
-        Me.ChangeNumberOfDecimals(Controller.NumDecimalDigits)
+        ControlExtensions.ChangeNumberOfDecimals(Me, Controller.NumDecimalDigits)
     End Sub
 
     ''' <summary>
@@ -161,7 +161,7 @@ Public Class RemoteDrillingGrid
     Private Sub btn_units_project_Click(sender As Object, e As EventArgs) Handles btn_units_project.Click
         'clicking only makes sense for state change
         If btn_units_project.Checked = False Then
-            Controller.Units = AwesomeGridEnumerations.GridUnits.ProjectUnits
+            Controller.Units = AwesomeGridEnumerations.GridUnits.Project
         End If
     End Sub
 
@@ -169,7 +169,7 @@ Public Class RemoteDrillingGrid
     ''' Semicolon-separated text, for CSV.
     ''' </summary>
     Private Sub btn_copy_CopyCSVClick(sender As Object, e As EventArgs) Handles btn_copy.CopyCSVClick
-        Dim str = SuperGridControl1.PrimaryGrid.CopyCellsToString(True, ";"c)
+        Dim str = CalteNor.DotNetBarExtensions.CopyCellsToString(SuperGridControl1.PrimaryGrid, True, ";"c)
         My.Computer.Clipboard.SetText(str)
     End Sub
 
@@ -178,7 +178,7 @@ Public Class RemoteDrillingGrid
     ''' Excel splits into columns on paste.
     ''' </summary>
     Private Sub btn_copy_CopyExcelClick(sender As Object, e As EventArgs) Handles btn_copy.CopyExcelClick, btn_copy.Click
-        Dim str = SuperGridControl1.PrimaryGrid.CopyCellsToString(True, Chr(Keys.Tab))
+        Dim str = CalteNor.DotNetBarExtensions.CopyCellsToString(SuperGridControl1.PrimaryGrid, True, Chr(Keys.Tab))
         My.Computer.Clipboard.SetText(str)
     End Sub
 

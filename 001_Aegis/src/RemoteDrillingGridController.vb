@@ -122,7 +122,7 @@ Public Class RemoteDrillingGridController
         Return New RemoteDrillingGridController()
     End Function
 
-    Public Sub Load(settings As IBindableObject)
+    Public Sub Load(settings As IBindableObject) Implements IBindableObject.Load
     End Sub
 
 End Class

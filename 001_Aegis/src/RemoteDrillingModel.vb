@@ -26,6 +26,15 @@ Public Class RemoteDrillingModel
     Private _aegisMeshes As AegisMeshList
     Private _settings As RemoteDrillingSettings
 
+    ''' <summary>The remote drilling of the ring's holes against the meshes, after the settings; computed when first asked.</summary>
+    Public Sub New(ring As RingEntity, meshes As AegisMeshList, settings As RemoteDrillingSettings)
+        _ringbase = ring
+        _aegisMeshes = meshes
+        _settings = settings
+        _distances = New Dictionary(Of Hole, Double)
+        _points = New Dictionary(Of Hole, System.Drawing.PointF)
+    End Sub
+
     ''' <summary>
     ''' Associates a hole to the remote drilling distance for that hole
     ''' </summary>

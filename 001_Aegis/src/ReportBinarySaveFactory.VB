@@ -129,7 +129,7 @@ Public Module ReportBinarySaveFactory
 
     Public Sub SaveToFile(ByVal report_template As Report, ByVal file_name As String)
         Using new_stream As GZipStream = New GZipStream(New IO.FileStream(file_name, FileMode.Create), CompressionMode.Compress)
-            report_template.Write(new_stream, calmeZo.Aegis.Base.Version.I1000)
+            report_template.Write(new_stream, calmeZo.Aegis.Base.Version.MostRecent)
         End Using
     End Sub
 

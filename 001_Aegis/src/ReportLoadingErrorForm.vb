@@ -9,6 +9,21 @@ Public Class ReportLoadingErrorForm
     Dim _exceptions As List(Of Exception)
     Dim grid_datasource As ComponentModel.BindingList(Of vo)
 
+    ''' <summary>One row per report file that failed to load, with the reason it failed.</summary>
+    Public Sub New(ByVal filenames As List(Of String), ByVal exceptions As List(Of Exception))
+        InitializeComponent()
+        _filenames = filenames
+        _exceptions = exceptions
+        grid_datasource = New ComponentModel.BindingList(Of vo)
+        For i As Integer = 0 To System.Math.Min(filenames.Count, exceptions.Count) - 1
+            grid_datasource.Add(New vo(filenames(i), exceptions(i)))
+        Next
+        grid_exceptions.DataSource = grid_datasource
+        Dim menu As New vm()
+        AddHandler menu.click, AddressOf ContextMenuItemClick
+        grid_exceptions.RowContextMenu = menu
+    End Sub
+
     Public Sub OpenFileLocation(ByVal grid_container As GridContainer)
         ' Anything other than a row bound to a vo, such as a group row, is ignored.
         Dim grid_row As GridRow = TryCast(grid_container, GridRow)
@@ -65,6 +80,11 @@ Public Class ReportLoadingErrorForm
 
         Private _exception As Exception
         Private _path As String
+
+        Public Sub New(ByVal path As String, ByVal exception As Exception)
+            _path = path
+            _exception = exception
+        End Sub
 
         Public ReadOnly Property Path As String
             Get

@@ -11,6 +11,8 @@ Public Class ReportSettings
 
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
     Public Event RemoteDrillingChanged(sender As Object, e As EventArgs)
+    ''' <summary>The explosive icons changed: their settings replaced, edited, loaded or their icons updated.</summary>
+    Public Event ExplosiveIconsChanged(sender As Object, e As EventArgs)
 
     Public Sub OnPropertyChanged(ByVal str As String)
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(str))
@@ -39,15 +41,34 @@ Public Class ReportSettings
     Private _explosiveIconSettings As IconMappingSettings
     Public Property ExplosiveIconSettings As IconMappingSettings
         Get
-            If _explosiveIconSettings Is Nothing Then _explosiveIconSettings = New IconMappingSettings
+            If _explosiveIconSettings Is Nothing Then Me.ExplosiveIconSettings = New IconMappingSettings
             Return _explosiveIconSettings
         End Get
         Set(value As IconMappingSettings)
             If value Is _explosiveIconSettings Then Return
+            If _explosiveIconSettings IsNot Nothing Then
+                RemoveHandler _explosiveIconSettings.PropertyChanged, AddressOf OnExplosiveIconsPropertyChanged
+                RemoveHandler _explosiveIconSettings.ValuesLoaded, AddressOf OnExplosiveIconsUpdated
+                RemoveHandler _explosiveIconSettings.IconsUpdated, AddressOf OnExplosiveIconsUpdated
+            End If
             _explosiveIconSettings = value
+            If _explosiveIconSettings IsNot Nothing Then
+                AddHandler _explosiveIconSettings.PropertyChanged, AddressOf OnExplosiveIconsPropertyChanged
+                AddHandler _explosiveIconSettings.ValuesLoaded, AddressOf OnExplosiveIconsUpdated
+                AddHandler _explosiveIconSettings.IconsUpdated, AddressOf OnExplosiveIconsUpdated
+            End If
             OnPropertyChanged(NameOf(ExplosiveIconSettings))
+            RaiseEvent ExplosiveIconsChanged(Me, EventArgs.Empty)
         End Set
     End Property
+
+    Private Sub OnExplosiveIconsPropertyChanged(sender As Object, e As PropertyChangedEventArgs)
+        RaiseEvent ExplosiveIconsChanged(Me, EventArgs.Empty)
+    End Sub
+
+    Private Sub OnExplosiveIconsUpdated(sender As Object, e As EventArgs)
+        RaiseEvent ExplosiveIconsChanged(Me, EventArgs.Empty)
+    End Sub
 
     Public Function Clone() As ReportSettings
         Dim copy As New ReportSettings

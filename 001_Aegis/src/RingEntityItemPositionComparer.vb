@@ -3,6 +3,10 @@ Imports UUBase.Common.Core
 Public Class RingEntityItemPositionComparer
     Implements IComparer(Of Object)
     Private ReadOnly _re As RingEntity
+
+    Public Sub New(ByVal re As RingEntity)
+        _re = re
+    End Sub
     ''' <summary>
     ''' Rings are ordered by their collar sorting angle. With no ring entity, every pair compares
     ''' equal.

@@ -9,6 +9,7 @@ Partial Public Class RingGlyphDisplaySettingsSection
 
     Public Sub New(global_settings As GlobalSettings, settings As Settings.NewProjectSettings.RingSetLevelDisplaySettings.RingView.ToeGlyphPositions.RingGlyphDisplaySettings)
         MyBase.New(global_settings, settings)
+        InitializeComponent()
         m_ring_glyph_display_settings = settings
         node_glyph.Tag = tab_ring_glyphs
         InitUIWithSettingVals()

@@ -39,7 +39,7 @@ Public Class RingMarkerLineDisplaySettingsSectionController
 
     Private Sub DrawingSetting_PropertyChanged(sender As Object, e As PropertyChangedEventArgs)
         ' Only the fixed-length key is mirrored here; other setting changes are ignored.
-        If (e.PropertyName = AppsInfo.Instance.AppsUIInfo.UnitConverter.PI_KEY_RING_MARKER_LINE_FIXED_LENGTH) Then
+        If (e.PropertyName = NameOf(RingMarkerLineDisplaySettings.FixedRingMarkerLineLength)) Then
             Me.FixedRingMarkerLength = Me.DrawingSetting.FixedRingMarkerLineLength
         End If
     End Sub

@@ -21,6 +21,7 @@ Public Class RingOutlineOverlayDisplaySettingsSection
 
     Public Sub New(global_settings As GlobalSettings, settings As RingOutlineOverlayDisplaySettings)
         MyBase.New(global_settings, settings)
+        InitializeComponent()
         _container = settings
         InitializeControls()
         AddHandler _container.PropertyChanged, AddressOf OnPropertyChanged

@@ -11,6 +11,8 @@ Partial Public Class RingSetRingViewItem
  Private _ringIndex As Integer?
  Public Const PI_RING_INDEX As String = "RingIndex"
  Dim _context As IReportItem.ItemContext
+ ''' <summary>Set while the item is read from a stream, so that its ring is chosen once all of it is read.</summary>
+ Private _loading As Boolean
 #End Region
 
 #Region "Properties"
@@ -161,6 +163,27 @@ Partial Public Class RingSetRingViewItem
 #End Region
 
 #Region " Serialization "
+
+ ''' <summary>
+ ''' Reads what writeToStream writes: the base data, then the context, a flag and, when it is set,
+ ''' the ring index; the ring is chosen once all is read.
+ ''' </summary>
+ Public Overrides Sub ReadFromStream(ByVal inputStream As System.IO.Stream)
+   _loading = True
+   Try
+     MyBase.ReadFromStream(inputStream)
+     Dim br As New BinaryReader(inputStream)
+     _context = CType(br.ReadInt32(), IReportItem.ItemContext)
+     If br.ReadBoolean() Then
+       _ringIndex = br.ReadInt32()
+     Else
+       _ringIndex = Nothing
+     End If
+   Finally
+     _loading = False
+   End Try
+   setupRing()
+ End Sub
 
  ''' <summary>
  ''' After the base data: an Int32 context, a Boolean flag, then an Int32 index only when the

@@ -8,14 +8,14 @@ Public Class RingSetSummaryTableItem
     End Sub
 
     <ComponentModel.Editor(GetType(PerRingSetTableHeader.CollectionEditor), GetType(System.Drawing.Design.UITypeEditor))>
-    Public ReadOnly Property Columns() As Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of TableHeader)
+    Public ReadOnly Property Columns() As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of TableHeader)
         Get
             Return _headers
         End Get
     End Property
 
     Public Overrides Sub LaunchEditor()
-        Dim editor As System.Drawing.Design.UITypeEditor = ComponentModel.TypeDescriptor.GetEditor(GetType(Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of PerRingSetTableHeader)), GetType(System.Drawing.Design.UITypeEditor))
+        Dim editor As System.Drawing.Design.UITypeEditor = ComponentModel.TypeDescriptor.GetEditor(GetType(UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of PerRingSetTableHeader)), GetType(System.Drawing.Design.UITypeEditor))
         Dim provider As New RuntimeServiceProvider
         editor.EditValue(provider, provider, _headers)
     End Sub

@@ -19,6 +19,7 @@ Partial Public Class RingViewDisplaySettingsForm
 
   Public Sub New(gs As GlobalSettings, values As RingViewDisplaySettings, section As RingViewDisplaySettingsSection)
     MyBase.New(gs)
+    InitializeComponent()
     _values = values
     _subSections.Add(section)
     AddControls()

@@ -21,6 +21,7 @@ Public Class RingViewDisplaySettingsSection
     ''' </summary>
     Public Sub New(global_settings As GlobalSettings, settings As RingViewDisplaySettings)
         MyBase.New(global_settings, settings)
+        InitializeComponent()
         displaySettings = settings
         _axesDisplaySettingsSection = New AxisDisplaySettingsSection(global_settings, settings.GridDisplaySettings)
         _primingPointDisplaySettingsSection = New PrimingPointDisplaySettingsSection(global_settings, settings.PrimingPointDisplaySettings)

@@ -1416,14 +1416,14 @@ Public Class RingViewItem
 
         ' These two entries have no Category. Their display names include the unit name at
         ' build time, and UpdateLengthAngleProperties rewrites them once the unit is known.
-        Dim ps_HideLineLengthByUnit = New PropertySettings(PropertyNames.PI_MINIMUM_LINE_LENGTH) With
+        Dim ps_HideLineLengthByUnit = New PropertySettings(DimensionConditionalVibility.PI_DISPLAY_LINE_MINIMUM_LENGTH) With
         {
         .DisplayName = String.Format(My.Resources.UI_Strings.str_Hide_Lines_Less_Than_Unit, DimensionConditionalVisibility.DisplayUnitName),
         .Description = My.Resources.UI_Strings.str_DisplayMinimumLineLength_Description
         }
         _propertySettingsList.Add(ps_HideLineLengthByUnit)
 
-        Dim ps_HideTextLengthByUnit = New PropertySettings(PropertyNames.PI_MINIMUM_TEXT_LENGTH) With
+        Dim ps_HideTextLengthByUnit = New PropertySettings(DimensionConditionalVibility.PI_DISPLAY_TEXT_MINIMUM_LENGTH) With
         {.DisplayName = String.Format(My.Resources.UI_Strings.str_Hide_Texts_Less_Than_Unit, DimensionConditionalVisibility.DisplayUnitName),
             .Description = My.Resources.UI_Strings.str_DisplayMinimumTextLength_Description
              }
@@ -1732,13 +1732,13 @@ Public Class RingViewItem
                 DimensionConditionalVisibility.setUnit(_ringSet.Scenario.Project.Metric)
             End If
 
-            Dim lengthProperty = GetPropertySettingsInList(PropertyNames.PI_MINIMUM_LINE_LENGTH)
+            Dim lengthProperty = GetPropertySettingsInList(DimensionConditionalVibility.PI_DISPLAY_LINE_MINIMUM_LENGTH)
 
             If lengthProperty IsNot Nothing Then
                 lengthProperty.DisplayName = String.Format(My.Resources.UI_Strings.str_Hide_Lines_Less_Than_Unit, DimensionConditionalVisibility.DisplayUnitName)
             End If
 
-            Dim textLengthProperty = GetPropertySettingsInList(PropertyNames.PI_MINIMUM_TEXT_LENGTH)
+            Dim textLengthProperty = GetPropertySettingsInList(DimensionConditionalVibility.PI_DISPLAY_TEXT_MINIMUM_LENGTH)
 
             If textLengthProperty IsNot Nothing Then
                 textLengthProperty.DisplayName = String.Format(My.Resources.UI_Strings.str_Hide_Texts_Less_Than_Unit, DimensionConditionalVisibility.DisplayUnitName)

@@ -24,7 +24,7 @@ Public Class RingsetHoleTimingLabelDisplayStyle
             ' An unchanged value exits before the notice, so bindings only hear about real
             ' changes.
             If _showAllHoleTimings = value Then Exit Property Else _showAllHoleTimings = value
-            OnPropertyChanged(SM.ShowAllHoleTimings)
+            OnPropertyChanged(PI_SHOW_ALL_HOLE_TIMINGS)
         End Set
     End Property
 
@@ -43,7 +43,7 @@ Public Class RingsetHoleTimingLabelDisplayStyle
         Set(ByVal value As TextStyle)
             ' Assigning Nothing is stored, and the next read replaces it with a fresh default.
             If Equals(value, _holeIDTextStyle) Then Exit Property Else _holeIDTextStyle = value
-            OnPropertyChanged(SM.HoleIDTextStyle)
+            OnPropertyChanged(PI_HOLE_ID_TEXT_STYLE)
         End Set
     End Property
 
@@ -59,7 +59,7 @@ Public Class RingsetHoleTimingLabelDisplayStyle
         End Get
         Set(ByVal value As TextStyle)
             If Equals(value, _holeDelaysTextStyle) Then Exit Property Else _holeDelaysTextStyle = value
-            OnPropertyChanged(SM.HoleDelaysTextStyle)
+            OnPropertyChanged(PI_HOLE_DELAYS_TEXT_STYLE)
         End Set
     End Property
 
@@ -76,7 +76,7 @@ Public Class RingsetHoleTimingLabelDisplayStyle
         End Get
         Set(ByVal value As LabelPosition)
             If _holeLabelPosition = value Then Exit Property Else _holeLabelPosition = value
-            OnPropertyChanged(SM.HoleLabelPosition)
+            OnPropertyChanged(PI_HOLE_LABEL_POSITION)
         End Set
     End Property
 
@@ -90,7 +90,7 @@ Public Class RingsetHoleTimingLabelDisplayStyle
         End Get
         Set(ByVal value As LabelPosition)
             If _delayLabelPosition = value Then Exit Property Else _delayLabelPosition = value
-            OnPropertyChanged(SM.DelayLabelPosition)
+            OnPropertyChanged(PI_DELAY_LABEL_POSITION)
         End Set
     End Property
 
@@ -104,7 +104,7 @@ Public Class RingsetHoleTimingLabelDisplayStyle
         End Get
         Set(ByVal value As Boolean)
             If Equals(value, _showTimingLabel) Then Exit Property Else _showTimingLabel = value
-            OnPropertyChanged(SM.ShowTimingLabel)
+            OnPropertyChanged(PI_SHOW_TIMING_LABEL)
         End Set
     End Property
 
@@ -118,7 +118,7 @@ Public Class RingsetHoleTimingLabelDisplayStyle
         End Get
         Set(ByVal value As Boolean)
             If Equals(value, _showHoleIDLabel) Then Exit Property Else _showHoleIDLabel = value
-            OnPropertyChanged(SM.ShowHoleIDLabel)
+            OnPropertyChanged(PI_SHOW_HOLE_ID_LABEL)
         End Set
     End Property
 

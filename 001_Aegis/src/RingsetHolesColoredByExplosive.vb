@@ -110,7 +110,7 @@ Public Class RingsetHolesColoredByExplosive
 
         ' Any other mode draws no fill, only the outline.
         Select Case Settings.ExplosiveHoleDrawingMode
-            Case RingsetHolesColoredByExplosiveDrawingSettings.HoleDrawStyle.NoHoles
+            Case RingsetHolesColoredByExplosiveDrawingSettings.HoleDrawStyle.Proportional
                 DrawHoleBackground(g, ellipse_bounds, hole)
             Case RingsetHolesColoredByExplosiveDrawingSettings.HoleDrawStyle.Elevation
                 DrawElevatedHole(g, ellipse_bounds, hole, plane)

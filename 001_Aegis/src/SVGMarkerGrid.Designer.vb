@@ -47,20 +47,20 @@ Partial Class SVGMarkerGrid
         '
         'btn_addRow
         '
-        Me.btn_addRow.Image = My.Resources.PNG.cells_row_add_16x16
+        Me.btn_addRow.Image = My.Resources.cells_row_add_16x16
         Me.btn_addRow.Name = "btn_addRow"
         resources.ApplyResources(Me.btn_addRow, "btn_addRow")
         '
         'btn_removeRow
         '
         Me.btn_removeRow.Enabled = False
-        Me.btn_removeRow.Image = My.Resources.PNG.cells_row_delete_16x16
+        Me.btn_removeRow.Image = My.Resources.cells_row_delete_16x16
         Me.btn_removeRow.Name = "btn_removeRow"
         resources.ApplyResources(Me.btn_removeRow, "btn_removeRow")
         '
         'btn_add_explosives
         '
-        Me.btn_add_explosives.Image = My.Resources.PNG.explosive_add_16x16
+        Me.btn_add_explosives.Image = My.Resources.explosive_add_16x16
         Me.btn_add_explosives.Name = "btn_add_explosives"
         resources.ApplyResources(Me.btn_add_explosives, "btn_add_explosives")
         '

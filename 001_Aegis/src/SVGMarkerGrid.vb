@@ -213,7 +213,7 @@ Public Class SVGMarkerGrid
             row.InfoText = text
 
             'setting the colour of the FIRST CELL:
-            row.RowStyles.Default.RowHeaderStyle.InfoRowImage = If(Not String.IsNullOrEmpty(text), My.Resources.PNG.error_red_small_16x16, Nothing)
+            row.RowStyles.Default.RowHeaderStyle.InfoRowImage = If(Not String.IsNullOrEmpty(text), My.Resources.error_red_small_16x16, Nothing)
             ' New Drawing.Color() is Color.Empty, which clears the warning background back to the
             ' grid's default.
             row.Cells(NameOf(SVGIconMapping.Name)).CellStyles.Default.Background.Color1 = If(String.IsNullOrEmpty(text), New Drawing.Color(), WarningColor)

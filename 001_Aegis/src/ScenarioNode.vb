@@ -144,50 +144,50 @@ Public Class ScenarioNode
             ' Remove is offered only when costs are already applied, on top of the IsReadOnly
             ' flag.
             Dim cost_list As Action() = {New Action(My.Resources.UI_Strings.str_Cost_Model, APPLY_COST_MODEL, False,
-                                                 BitmapExtensions.GetMenuImage(My.Resources.RSC16_GL.cost_model_new_16x16, IsReadOnly),
+                                                 BitmapExtensions.GetMenuImage(My.Resources.cost_model_new_16x16, IsReadOnly),
                                                  IsReadOnly, False), New Action(My.Resources.UI_Strings.str_Cost_Model, REMOVE_COST_MODEL, False,
-                                                 BitmapExtensions.GetMenuImage(My.Resources.RSC16_GL.cost_model_delete_16x16, IsReadOnly),
+                                                 BitmapExtensions.GetMenuImage(My.Resources.cost_model_delete_16x16, IsReadOnly),
                                                  Me.Scenario.CostsApplied IsNot Nothing AndAlso IsReadOnly, False)}
 
 
             Dim export_list As Action() = {New Action(My.Resources.UI_Strings.str_Export, IREDES_COMMAND, False,
-                                                  My.Resources.RSC16_GL.save_16x16,
+                                                  My.Resources.save_16x16,
                                                   True, False),
                                         New Action(My.Resources.UI_Strings.str_Export, EXPORT_HOLE_COLLARS_COMMAND, False, Nothing, True, False),
                                         New Action(My.Resources.UI_Strings.str_Export, EXPORT_HOLE_TOES_COMMAND, False, Nothing, True, False),
-                                        New Action(My.Resources.UI_Strings.str_Export, DATAMINE_COMMAND, False, My.Resources.RSC16_GL.save_16x16,
+                                        New Action(My.Resources.UI_Strings.str_Export, DATAMINE_COMMAND, False, My.Resources.save_16x16,
                                                   True, False),
-                                        New Action(My.Resources.UI_Strings.str_Export, EXPORT_RING_MARKERS_COMMAND, False, My.Resources.RSC16_GL.save_16x16,
+                                        New Action(My.Resources.UI_Strings.str_Export, EXPORT_RING_MARKERS_COMMAND, False, My.Resources.save_16x16,
                                                   True, False),
-                                        New Action(My.Resources.UI_Strings.str_Export, EXPORT_LASER_LINES_COMMAND, False, My.Resources.RSC16_GL.save_16x16,
+                                        New Action(My.Resources.UI_Strings.str_Export, EXPORT_LASER_LINES_COMMAND, False, My.Resources.save_16x16,
                                                   True, False),
                                         New Action(My.Resources.UI_Strings.str_Export, EXPORT_LASER_LINES_AND_RING_MARKERS_COMMAND, False,
-                                                  My.Resources.RSC16_GL.save_16x16, True, False),
+                                                  My.Resources.save_16x16, True, False),
                                         New Action(My.Resources.UI_Strings.str_Export, EXPORT_RING_PIVOT_MARKERS_COMMAND, False,
-                                                   My.Resources.RSC16_GL.save_16x16, True, False),
+                                                   My.Resources.save_16x16, True, False),
                                         New Action(My.Resources.UI_Strings.str_Export, EXPORT_RING_POINTS_COMMAND, False,
-                                                   My.Resources.RSC16_GL.save_16x16, True, False),
+                                                   My.Resources.save_16x16, True, False),
                                                    New Action(My.Resources.UI_Strings.str_Import1, IMPORT_RINGS_FROM_FILE, False,
                                              BitmapExtensions.GetMenuImage(Nothing, IsReadOnly), IsReadOnly, False)}
 
             ' Creating ring sets or blasts is allowed only in the active scenario. Clone and
             ' comments depend on IsReadOnly alone.
             Dim final_list As Action() = {New Action(CREATE_RING_SET_COMMAND, CREATE_RING_SET_COMMAND, False,
-                                                  BitmapExtensions.GetMenuImage(My.Resources.RSC16_GL.ringset_new_16x16, IsReadOnly),
+                                                  BitmapExtensions.GetMenuImage(My.Resources.ringset_new_16x16, IsReadOnly),
                                                   _scenario.Project.ActiveScenario Is _scenario AndAlso IsReadOnly,
                                                   False),
                                           New Action(CREATE_BLAST_COMMAND, CREATE_BLAST_COMMAND, False,
-                                                  BitmapExtensions.GetMenuImage(My.Resources.RSC16_GL.blast_new_16x16, IsReadOnly),
+                                                  BitmapExtensions.GetMenuImage(My.Resources.blast_new_16x16, IsReadOnly),
                                                   _scenario.Project.ActiveScenario Is _scenario AndAlso IsReadOnly,
                                                   False),
                                         New Action(CLONE_SCENARIO_COMMAND, CLONE_SCENARIO_COMMAND, False,
-                                                  BitmapExtensions.GetMenuImage(My.Resources.RSC16_GL.scenario_clone_16x16, IsReadOnly),
+                                                  BitmapExtensions.GetMenuImage(My.Resources.scenario_clone_16x16, IsReadOnly),
                                                    IsReadOnly, False),
                                         New Action(MAKE_ACTIVE_COMMAND, MAKE_ACTIVE_COMMAND, False, Nothing,
                                                     _scenario.Project.ActiveScenario IsNot _scenario, False),
                                         New Action(PROPERTIES_COMMAND, PROPERTIES_COMMAND, False,
-                                                   My.Resources.RSC16_GL.info_16x16, True, False),
-                                        New Action(COMMENTS, COMMENTS, False, BitmapExtensions.GetMenuImage(My.Resources.RSC16_GL.comment_16x16,
+                                                   My.Resources.info_16x16, True, False),
+                                        New Action(COMMENTS, COMMENTS, False, BitmapExtensions.GetMenuImage(My.Resources.comment_16x16,
                                                                                            IsReadOnly), IsReadOnly, False)}
 
             ' Menu order is fixed: scenario commands, then export and import, then costing.
@@ -293,10 +293,10 @@ Public Class WireframeCollectionNode
             End If
 
             Return New Action() {New Action(IMPORT_COMMAND, IMPORT_COMMAND, False,
-                                                  BitmapExtensions.GetMenuImage(My.Resources.RSC16_GL.import_into_folder_16x16, IsReadOnly),
+                                                  BitmapExtensions.GetMenuImage(My.Resources.import_into_folder_16x16, IsReadOnly),
                                                   IsReadOnly, False),
                                         New Action(CLEAR_ALL_COMMAND, CLEAR_ALL_COMMAND, False,
-                                                  BitmapExtensions.GetMenuImage(My.Resources.RSC16_GL.delete_16x16, IsReadOnly),
+                                                  BitmapExtensions.GetMenuImage(My.Resources.delete_16x16, IsReadOnly),
                                                   IsReadOnly, False)}
         End Get
     End Property

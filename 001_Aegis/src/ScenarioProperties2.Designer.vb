@@ -360,7 +360,7 @@ Partial Class ScenarioProperties2
         '
         'PictureBox1
         '
-        Me.PictureBox1.Image = My.Resources.GlobalResources.scenario_48x48
+        Me.PictureBox1.Image = My.Resources.scenario_48x48
         resources.ApplyResources(Me.PictureBox1, "PictureBox1")
         Me.PictureBox1.Name = "PictureBox1"
         Me.PictureBox1.TabStop = False
@@ -397,8 +397,8 @@ Partial Class ScenarioProperties2
         Me.txtb_description.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
         resources.ApplyResources(Me.txtb_description, "txtb_description")
         Me.txtb_description.Name = "txtb_description"
-        Me.txtb_description.RichText = My.Resources.GlobalResources.Scenario_Properties
-        Me.txtb_description.Rtf = My.Resources.GlobalResources.Scenario_Properties
+        Me.txtb_description.RichText = My.Resources.UI_Strings.Scenario_Properties
+        Me.txtb_description.Rtf = My.Resources.UI_Strings.Scenario_Properties
         '
         'tab_comments
         '

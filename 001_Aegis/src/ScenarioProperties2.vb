@@ -12,6 +12,24 @@ Partial Public Class ScenarioProperties2
     Private _CommitChanges As Boolean
     Private _CheckforChanges As Boolean
 
+    ''' <summary>
+    ''' The scenario's name, comments and custom variables, changed through one command that is undone unless the
+    ''' form is closed with OK; the comments tab comes first when showComments.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, scenario As Scenario, showComments As Boolean)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _scenario = scenario
+        _command = New UpdateScenarioPropertiesCommand(scenario)
+        txt_scenario_name.Text = scenario.ID
+        txtb_description.Text = scenario.Comments
+        CustomVariablesControl.SetupVariables(scenario.Variables)
+        If showComments Then SuperTabControl.SelectedTab = tab_comments
+        _CheckforChanges = True
+        AddHandler Me.FormClosing, AddressOf FormIsClosing
+        AddHandler Me.HelpButtonClicked, AddressOf help_is_clicked
+    End Sub
+
     Public Sub cancelbuttonpressed(ByVal sender As Object, ByVal e As EventArgs) Handles btn_cancel.Click
         Me.Close()
     End Sub

@@ -10,4 +10,11 @@ Public Class ScreenHole
     Public ReadOnly Property WorldPoint As Point3
 
     Public Property Radius As Single
+
+    ''' <summary>A hole drawn at a screen point, standing for a world point, with a screen radius.</summary>
+    Public Sub New(centerPoint As PointF, worldPoint As Point3, radius As Single)
+        Me.CenterPoint = centerPoint
+        Me.WorldPoint = worldPoint
+        Me.Radius = radius
+    End Sub
 End Class

@@ -4,6 +4,15 @@ Imports UUBase.Common.Core
 Partial Public Class SelectableRingObjectsTree
     Inherits SelectableRingsStopesTree
 
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    Public Sub New(container As System.ComponentModel.IContainer)
+        MyBase.New(container)
+        InitializeComponent()
+    End Sub
+
     ''' <summary>
     ''' These members are compared with &lt; and &gt; elsewhere, so their declaration order is the
     ''' depth order from Project down to All. Reordering or inserting members changes which levels
@@ -277,7 +286,7 @@ Partial Public Class SelectableRingObjectsTree
 
                 ' The hole goes through the indexer called with True, which is the same indexer
                 ' OnActiveHoleChanged reads the selected hole from.
-                _interactionObject(True) = CType(node, HoleNode).Hole
+                _interactionObject.ActiveHole(True) = CType(node, HoleNode).Hole
             ElseIf TypeOf (node) Is ChargeNode Then
                 rnode1 = CType(node.Parent.Parent, RingNodeEx)
                 HandleRingNodeSelected(rnode1)
@@ -389,7 +398,7 @@ Partial Public Class SelectableRingObjectsTree
             ' empties the tree.
             BuildTree(scen, Nothing, _levelsOfSubtree)
         Else
-            ClearAndDisposeAllNodes()
+            Me.Nodes.Clear()
         End If
     End Sub
 
@@ -428,7 +437,7 @@ Partial Public Class SelectableRingObjectsTree
     End Sub
 
     Private Sub OnActiveHoleChanged(obj As Object) Handles _interactionObject.ActiveHoleChanged
-        Dim selHole As Hole = CType(obj, ProjectInteractionObject)(True)
+        Dim selHole As Hole = CType(obj, ProjectInteractionObject).ActiveHole(True)
 
         If Not selHole Is Nothing Then
             If Me._treeRootLevel >= LeavesNode.Hole Then
@@ -719,6 +728,11 @@ Partial Public Class SelectableRingObjectsTree
     Public Class RingNodeEx
         Inherits SelectableRingsStopesTree.RingNode
 
+        ''' <summary>A ring node of a tree that lists the ring's holes, charges and priming points down to the given level.</summary>
+        Public Sub New(ring As RingEntity, isMetric As Boolean, levelsOfSubtree As LeavesNode, showCheckBoxWhenRingHasNoHoles As Boolean)
+            MyBase.New(ring, isMetric, True, False, showCheckBoxWhenRingHasNoHoles, True, True, False, False, True, False)
+        End Sub
+
         Public ReadOnly Property ItemCheckBoxVisible As Boolean
             Get
                 Return Me._ring_cell.CheckBoxVisible
@@ -731,6 +745,15 @@ Partial Public Class SelectableRingObjectsTree
         Inherits DevComponents.AdvTree.Node
         Private _hole As Hole
         Private _cell As DevComponents.AdvTree.Cell
+
+        ''' <summary>A node of the hole, shown with its ID; a locked hole gets no check box.</summary>
+        Public Sub New(hole As Hole, ring As RingEntity, levelsOfSubtree As LeavesNode)
+            _hole = hole
+            _cell = Cells(0)
+            Text = hole.Id
+            _cell.CheckBoxStyle = DevComponents.DotNetBar.eCheckBoxStyle.CheckBox
+            _cell.CheckBoxVisible = Not hole.IsLocked
+        End Sub
 
         Public ReadOnly Property ItemCheckBoxVisible As Boolean
             Get
@@ -751,6 +774,14 @@ Partial Public Class SelectableRingObjectsTree
         Private _slot As Slot
         Private _cell As DevComponents.AdvTree.Cell
 
+        Public Sub New(slot As Slot, ring As RingEntity, levelsOfSubtree As LeavesNode)
+            _slot = slot
+            _cell = Cells(0)
+            Text = slot.Id
+            _cell.CheckBoxStyle = DevComponents.DotNetBar.eCheckBoxStyle.CheckBox
+            _cell.CheckBoxVisible = True
+        End Sub
+
         Public ReadOnly Property ItemCheckBoxVisible As Boolean
             Get
                 Return Me._cell.CheckBoxVisible
@@ -770,6 +801,15 @@ Partial Public Class SelectableRingObjectsTree
         Private _charge As Charge
         Private _cell As DevComponents.AdvTree.Cell
 
+        ''' <summary>A node of the charge, shown with its number in the hole and its explosive.</summary>
+        Public Sub New(charge As Charge, ring As RingEntity, levelsOfSubtree As LeavesNode, isMetric As Boolean, stageId As Integer)
+            _charge = charge
+            _cell = Cells(0)
+            Text = String.Format("{0} {1}", stageId, charge.Explosive?.ID)
+            _cell.CheckBoxStyle = DevComponents.DotNetBar.eCheckBoxStyle.CheckBox
+            _cell.CheckBoxVisible = True
+        End Sub
+
         Public ReadOnly Property ItemCheckBoxVisible As Boolean
             Get
                 Return Me._cell.CheckBoxVisible
@@ -787,6 +827,14 @@ Partial Public Class SelectableRingObjectsTree
     Public Class PrimePointNode
         Inherits DevComponents.AdvTree.Node
         Private _prime As PrimingPoint
+
+        ''' <summary>A node of the priming point, shown with its number in the charge and its primer.</summary>
+        Public Sub New(primingPoint As PrimingPoint, ring As RingEntity, isMetric As Boolean, stageId As Integer)
+            _prime = primingPoint
+            Text = String.Format("{0} {1}", stageId, primingPoint.Primer?.ID)
+            Cells(0).CheckBoxStyle = DevComponents.DotNetBar.eCheckBoxStyle.CheckBox
+            Cells(0).CheckBoxVisible = True
+        End Sub
 
         Public ReadOnly Property PrimingPoint As PrimingPoint
             Get
@@ -809,6 +857,10 @@ Partial Public Class SelectableRingObjectsTree
         Private _charges As List(Of Charge)
         Private _primes As List(Of PrimingPoint)
         Private _slots As List(Of Slot)
+
+        Public Sub New(ring As RingEntity)
+            _ring = ring
+        End Sub
 
         ''' <summary>
         ''' Slots and the ring are kept. The getters recreate empty lists for the cleared fields, so

@@ -15,6 +15,16 @@ Imports UUBase.Common.Math.Units
 Public Class SelectableRingsStopesTree
     Inherits DeselectableCheckboxAdvTree
 
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    ''' <summary>A tree that its form's components dispose.</summary>
+    Public Sub New(container As System.ComponentModel.IContainer)
+        Me.New()
+        container?.Add(Me)
+    End Sub
+
 #Region "Declarations"
 
     ''' <summary>
@@ -817,6 +827,12 @@ Public Class SelectableRingsStopesTree
         ''' <summary> The project. </summary>
         Public ReadOnly Property Project As Project
 
+        Public Sub New(project As Project)
+            Me.Project = project
+            Text = project.Header?.Id
+            Expand()
+        End Sub
+
 #End Region 'Properties
 
     End Class
@@ -832,6 +848,13 @@ Public Class SelectableRingsStopesTree
         ''' <summary> The scenario. </summary>
         Public ReadOnly Property Scenario As Scenario
 
+        ''' <summary>A node shown with the scenario's ID (the tree finds the active scenario by it).</summary>
+        Public Sub New(scenario As Scenario)
+            Me.Scenario = scenario
+            Text = scenario.ID
+            Expand()
+        End Sub
+
 #End Region 'Properties
 
     End Class
@@ -846,6 +869,15 @@ Public Class SelectableRingsStopesTree
 
         ''' <summary> The stope. </summary>
         Public ReadOnly Property Stope As RingSet
+
+        ''' <summary>A node shown with the ring set's ID, with a check box when asked.</summary>
+        Public Sub New(stope As RingSet, showCheckBox As Boolean)
+            Me.Stope = stope
+            Text = stope.ID
+            Cells(0).CheckBoxVisible = showCheckBox
+            Cells(0).CheckBoxStyle = eCheckBoxStyle.CheckBox
+            Expand()
+        End Sub
 
 #End Region 'Properties
 
@@ -870,6 +902,41 @@ Public Class SelectableRingsStopesTree
         Private Shared _Rounding As Rounding = New Rounding(Rounding.RoundingOptions.None, 0.001)
         Private Shared _LengthConverter As LengthConverter = New LengthConverter(Length.Unit.Meter, Length.Unit.Centimeter)
         Protected _IsMetric As Boolean
+
+        ''' <summary>A node of the ring that can be checked.</summary>
+        Public Sub New(ring As RingEntity, isMetric As Boolean, showCheckBox As Boolean)
+            Me.New(ring, isMetric, showCheckBox, False, True, True, True, False, False, True, False)
+        End Sub
+
+        ''' <summary>
+        ''' A node of the ring, shown with its ID. Its check box shows when asked, unless the ring is excluded, has
+        ''' no holes (and such rings get none), is locked or in a blast (and such rings may not be chosen), or is
+        ''' a duplicate that may not be chosen. Edited rings get a status text when marked.
+        ''' </summary>
+        Public Sub New(ring As RingEntity, isMetric As Boolean, showCheckBox As Boolean, excludeFromSelection As Boolean,
+                       showCheckBoxWhenRingHasNoHoles As Boolean, allowLockedRingSelection As Boolean,
+                       allowSelectAssociatedWithBlast As Boolean, markRingsInBlast As Boolean, markEditedRings As Boolean,
+                       allowDuplicateSelection As Boolean, duplicateRing As Boolean)
+            _Ring = ring
+            _IsMetric = isMetric
+            _ring_excluded_from_selection = excludeFromSelection
+            _allow_locked_ring_selection = allowLockedRingSelection
+            _ring_cell = Cells(0)
+            Text = ring.Id
+            If markEditedRings Then
+                _ring_cell_status = New Cell()
+                Cells.Add(_ring_cell_status)
+                UpdateRingStatus()
+            End If
+            Dim hasHoles As Boolean = ring.Ring IsNot Nothing AndAlso ring.Ring.Holes IsNot Nothing AndAlso ring.Ring.Holes.Count > 0
+            Dim checkable As Boolean = showCheckBox AndAlso Not excludeFromSelection AndAlso
+                (hasHoles OrElse showCheckBoxWhenRingHasNoHoles) AndAlso
+                (allowLockedRingSelection OrElse Not ring.ContainsLockedHoles) AndAlso
+                (allowSelectAssociatedWithBlast OrElse Not RingEntityAccessors.RingAssociatedWithBlast(ring)) AndAlso
+                (allowDuplicateSelection OrElse Not duplicateRing)
+            SetCheckbox(checkable)
+            If markRingsInBlast OrElse markEditedRings Then UpdateImage()
+        End Sub
 #Region "Properties"
 
         ''' <summary> The ring. </summary>
@@ -906,7 +973,7 @@ Public Class SelectableRingsStopesTree
             If Me._ring_cell_status IsNot Nothing Then
                 ' Any edit state other than None shows the manual-changes text. None clears
                 ' the text instead of leaving the old value.
-                Me._ring_cell_status.Text = If(Me.Ring.EditState <> EditState.None, My.Resources.UI_Strings.str_Manual_Changes, String.Empty)
+                Me._ring_cell_status.Text = If(Me.Ring.EditState <> RingEntity.EditStates.Unedited, My.Resources.UI_Strings.str_Manual_Changes, String.Empty)
             End If
         End Sub
 
@@ -923,7 +990,7 @@ Public Class SelectableRingsStopesTree
                 Me.Image = My.Resources.ring_information_16x16
                 Me.ImageExpanded = My.Resources.ring_information_16x16
             End If
-            If Me.Ring.EditState <> EditState.None Then
+            If Me.Ring.EditState <> RingEntity.EditStates.Unedited Then
                 Me.Image = My.Resources.ring_manual_changes_16x16
                 Me.ImageExpanded = My.Resources.ring_manual_changes_16x16
             End If
@@ -959,6 +1026,19 @@ Public Class SelectableRingsStopesTree
         Private Shared _Rounding As Rounding = New Rounding(Rounding.RoundingOptions.None, 0.001)
         Private Shared _LengthConverter As LengthConverter = New LengthConverter(Length.Unit.Meter, Length.Unit.Centimeter)
         Protected _IsMetric As Boolean
+
+        ''' <summary>
+        ''' A node of the blast, shown with its ID; its check box shows when asked, unless the blast is excluded or
+        ''' has no rings (and such blasts get none).
+        ''' </summary>
+        Public Sub New(blast As Blast, isMetric As Boolean, showCheckBox As Boolean, excludeFromSelection As Boolean, showCheckBoxWhenBlastHasNoCharges As Boolean)
+            _blast = blast
+            _IsMetric = isMetric
+            _blastCell = Cells(0)
+            Text = blast.Id
+            Image = My.Resources.blast_16x16
+            SetCheckbox(showCheckBox AndAlso Not excludeFromSelection AndAlso (showCheckBoxWhenBlastHasNoCharges OrElse blast.RingEntities.Count > 0))
+        End Sub
 #Region "Properties"
 
         ''' <summary> The blast. </summary>

@@ -96,7 +96,7 @@ Public Class SequenceTableItem
         Dim result As String()
         ReDim result(_headers.Count * _numberOfColumns - 1)
         For i = 0 To _headers.Count - 1
-            For j = 0 To _numberOfColumns - 1
+            For j As Integer = 0 To _numberOfColumns - 1
                 result(i + j * _headers.Count) = CType(_headers(i), PerSequenceTableHeader).getHeader(_project.Metric)
             Next
         Next

@@ -31,7 +31,7 @@ Public Class SimpleDelimitedInputTestForm
         ' Custom units leave is_metric unchanged.
         If Me.Units = AwesomeGridEnumerations.GridUnits.UserUnits1 Then
         Else
-            If Me.Units = AwesomeGridEnumerations.GridUnits.Metric OrElse (Me.Units = AwesomeGridEnumerations.GridUnits.ProjectUnits AndAlso ActiveProject.Metric = True) Then
+            If Me.Units = AwesomeGridEnumerations.GridUnits.Metric OrElse (Me.Units = AwesomeGridEnumerations.GridUnits.Project AndAlso ActiveProject.Metric = True) Then
                 is_metric = True
             Else
                 is_metric = False
@@ -57,7 +57,7 @@ Public Class SimpleDelimitedInputTestForm
 
 
     Private Sub Btn_show_trailing_zeros_CheckedChanged(sender As Object, e As EventArgs)
-        Me.ShowTrailingZeros(Me.ButtonItem3.Checked)
+        ControlExtensions.ShowTrailingZeros(Me, Me.ButtonItem3.Checked)
         If DelimitedDoubleUnitInput1.ShowTrailingZeros Then
         End If
 
@@ -69,14 +69,14 @@ Public Class SimpleDelimitedInputTestForm
         If m_number_of_decimals < 15 Then
             m_number_of_decimals += 1
         End If
-        Me.ChangeNumberOfDecimals(m_number_of_decimals)
+        ControlExtensions.ChangeNumberOfDecimals(Me, m_number_of_decimals)
 
     End Sub
     Private Sub btn_decrease_decimal_places_Click(sender As Object, e As EventArgs) Handles ButtonItem2.Click
         If m_number_of_decimals > 0 Then
             m_number_of_decimals -= 1
         End If
-        Me.ChangeNumberOfDecimals(m_number_of_decimals)
+        ControlExtensions.ChangeNumberOfDecimals(Me, m_number_of_decimals)
     End Sub
 
     ''' <summary>
@@ -84,7 +84,7 @@ Public Class SimpleDelimitedInputTestForm
     ''' </summary>
     Private Sub btn_show_trailing_zeros_Click(sender As Object, e As EventArgs) Handles btn_show_trailing_zeros.CheckedChanged
 
-        Me.ShowTrailingZeros(btn_show_trailing_zeros.Checked)
+        ControlExtensions.ShowTrailingZeros(Me, btn_show_trailing_zeros.Checked)
 
     End Sub
 
@@ -119,7 +119,7 @@ next_control:
         If Me.btn_metric_units.Checked Then
             Me.Units = AwesomeGridEnumerations.GridUnits.Metric
         ElseIf Me.btn_project_units.Checked Then
-            Me.Units = AwesomeGridEnumerations.GridUnits.ProjectUnits
+            Me.Units = AwesomeGridEnumerations.GridUnits.Project
         Else
             Me.Units = AwesomeGridEnumerations.GridUnits.UserUnits1
         End If
@@ -137,7 +137,7 @@ next_control:
                 m_units = value
                 Me.InitializeDoubleInputs()
                 ' Unit selectors are shown only for custom units.
-                Me.ShowUnitSelectors(Me.Units = AwesomeGridEnumerations.GridUnits.UserUnits1)
+                ControlExtensions.ShowUnitSelectors(Me, Me.Units = AwesomeGridEnumerations.GridUnits.UserUnits1)
             End If
         End Set
     End Property

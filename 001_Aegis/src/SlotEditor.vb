@@ -601,39 +601,39 @@ Partial Public Class SlotEditor
 
         Me._defCtxCopy = New CalteNor.Components.ContextMenuItem(ctxBar,
                                                                   My.Resources.UI_Strings.str_Copy,
-                                                                  My.Resources.calmeZo_Aegis_UI_SharedResources._16x16.clipboard_copy)
+                                                                  My.Resources.clipboard_copy)
 
         AddHandler Me._defCtxCopy.Click, AddressOf Me._ctxCopy
 
 
         Me._defCtxCut = New CalteNor.Components.ContextMenuItem(ctxBar,
                                                                  My.Resources.UI_Strings.str_Cut,
-                                                                 My.Resources.calmeZo_Aegis_UI_SharedResources._16x16.clipboard_cut)
+                                                                 My.Resources.clipboard_cut)
 
         AddHandler Me._defCtxCut.Click, AddressOf Me._ctxCut
 
 
         Me._defCtxPaste = New CalteNor.Components.ContextMenuItem(ctxBar,
                                                                    My.Resources.UI_Strings.str_Paste,
-                                                                   My.Resources.calmeZo_Aegis_UI_SharedResources._16x16.clipboard_paste_16x16)
+                                                                   My.Resources.clipboard_paste_16x16)
 
         AddHandler Me._defCtxPaste.Click, AddressOf Me._ctxPaste
 
         Me._defCtxDelete = New CalteNor.Components.ContextMenuItem(ctxBar,
                                                                     My.Resources.UI_Strings.str_Delete,
-                                                                    My.Resources.calmeZo_Aegis_UI_SharedResources._16x16.delete_16x16)
+                                                                    My.Resources.delete_16x16)
         Me._defCtxDelete.BeginGroup = True
         AddHandler Me._defCtxDelete.Click, AddressOf Me._ctxDelete
 
         Me._defCtxAddReamed = New CalteNor.Components.ContextMenuItem(ctxBar,
                                                                        My.Resources.UI_Strings.str_Add_Reamed_Diameter,
-                                                                       My.Resources.calmeZo_Aegis_UI_SharedResources._16x16.add_hole_16x16)
+                                                                       My.Resources.add_hole_16x16)
         Me._defCtxAddReamed.BeginGroup = True
 
 
         Me._defCtxAddHoleDiameter = New CalteNor.Components.ContextMenuItem(ctxBar,
                                                                              My.Resources.UI_Strings.str_Add_Diameter,
-                                                                             My.Resources.calmeZo_Aegis_UI_SharedResources._16x16.add_hole_16x16)
+                                                                             My.Resources.add_hole_16x16)
 
         AddHandler Me._defCtxAddHoleDiameter.Click, AddressOf Me._ctxHoleDiaChanged
 

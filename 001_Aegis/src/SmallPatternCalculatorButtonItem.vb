@@ -58,7 +58,7 @@ Public Class SmallPatternCalculatorButtonItem
 
             If _use_superttoolip Then
                 ' The rich tooltip carries its own text, so the plain Tooltip is left as it is.
-                SuperTooltip.SetSuperTooltip(Me, New SuperTooltipInfo(My.Resources.UI_Strings.str_Open_VOD_Pattern_Calculator, "", My.Resources.UI_Strings.str_Determine_explosive_values_for, My.Resources.Aegis_16x16.calculator_32x32, Nothing, eTooltipColor.Yellow))
+                SuperTooltip.SetSuperTooltip(Me, New SuperTooltipInfo(My.Resources.UI_Strings.str_Open_VOD_Pattern_Calculator, "", My.Resources.UI_Strings.str_Determine_explosive_values_for, My.Resources.calculator_32x32, Nothing, eTooltipColor.Yellow))
             Else
                 ' Removing the rich tooltip falls back to a plain tooltip with the same
                 ' description text.

@@ -77,7 +77,7 @@ Partial Public Class StopeDiameterTableItem
             ' Each row needs its own array because the list keeps references, and reusing one
             ' array would make every row show the last radius.
             valueRow = New String(_headers.Count - 1) {}
-            For j = 0 To _headers.Count - 1
+            For j As Integer = 0 To _headers.Count - 1
                 ' 2000 is 2 (radius to diameter) times 1000, matching the millimetre unit the
                 ' Diameter column converts from. For example, a key of 0.0445 gives 89.
                 valueRow(j) = CType(_headers(j), PerStopeDiameterTableHeader).getValue(2000 * radius, stopeData.Value, _project.Metric)
@@ -104,7 +104,7 @@ Partial Public Class StopeDiameterTableItem
         ' Totals are added after sorting so they always stay at the bottom.
         If _showTotals Then
             valueRow = New String(_headers.Count - 1) {}
-            For j = 0 To _headers.Count - 1
+            For j As Integer = 0 To _headers.Count - 1
                 valueRow(j) = CType(_headers(j), PerStopeDiameterTableHeader).getTotal(_ringSet, _project.Metric)
             Next
             result.Add(valueRow)

@@ -507,12 +507,12 @@ Public Class StopeLayoutGrid
     ''' </summary>
     Private Sub btn_decrease_digits_Click(sender As Object, e As EventArgs) Handles btn_decrease_digits.Click
         Controller.DecreaseDecimalDigits()
-        Me.ChangeNumberOfDecimals(Controller.DisplaySettings.NumDecimalDigits)
+        ControlExtensions.ChangeNumberOfDecimals(Me, Controller.DisplaySettings.NumDecimalDigits)
     End Sub
 
     Private Sub btn_increase_digits_Click(sender As Object, e As EventArgs) Handles btn_increase_digits.Click
         Controller.IncreaseDecimalDigits()
-        Me.ChangeNumberOfDecimals(Controller.DisplaySettings.NumDecimalDigits)
+        ControlExtensions.ChangeNumberOfDecimals(Me, Controller.DisplaySettings.NumDecimalDigits)
     End Sub
 
     ''' <summary>
@@ -538,7 +538,7 @@ Public Class StopeLayoutGrid
 
     Private Sub btn_units_columns_Click(sender As Object, e As EventArgs) Handles btn_units_columns.Click
         If btn_units_columns.Checked = False Then
-            Controller.DisplaySettings.Units = AwesomeGridEnumerations.GridUnits.Column
+            Controller.DisplaySettings.Units = AwesomeGridEnumerations.GridUnits.ColumnSpecific
         End If
     End Sub
 

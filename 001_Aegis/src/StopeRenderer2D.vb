@@ -364,6 +364,12 @@ Partial Public Class StopeRenderer2D
     ''' </summary>
     Public Property TimingTextFontColor As Color
 
+    ''' <summary>
+    ''' The section is seen from the other side. The view that makes the renderer mirrors the plane's
+    ''' axes itself; this tells the renderer so.
+    ''' </summary>
+    Public Property ReflectView As Boolean
+
     Private _slotOutlineType As DrillOutlineType
 
     ''' <summary>

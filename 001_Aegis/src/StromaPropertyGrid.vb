@@ -41,6 +41,16 @@ Partial Public Class StromaPropertyGrid
     Const PROPERTY_NAME_THICKNESS As String = "Thickness" ' Do not translate
     Const PROPERTY_NAME_DASH_STYLE As String = "DashStyle" ' Do not translate
 
+    ''' <summary>A grid that shows the program's names and categories for the common image, font and line properties.</summary>
+    Public Sub New()
+        CreateCategories()
+    End Sub
+
+    Public Sub New(container As System.ComponentModel.IContainer)
+        Me.New()
+        container?.Add(Me)
+    End Sub
+
     ' Private Methods
     ' Adds the display settings for common image, font and line properties
     Private Sub AddDefaultSettings()
@@ -351,16 +361,16 @@ Partial Public Class StromaPropertyGrid
             ' the other branches.
             Case GetType(CADViewportControl.CADHintWindowDisplayStatus)
                 Select Case DirectCast(e.TypedValue, CADViewportControl.CADHintWindowDisplayStatus)
-                    Case CADViewportControl.CADHintWindowDisplayStatus.ExternalHints
+                    Case CADViewportControl.CADHintWindowDisplayStatus.External_Hints
                         e.StringValue = My.Resources.UI_Strings.str_External_hints
                         e.IsConverted = True
-                    Case CADViewportControl.CADHintWindowDisplayStatus.FullIntegration
+                    Case CADViewportControl.CADHintWindowDisplayStatus.Full_CAD_Integration
                         e.StringValue = My.Resources.UI_Strings.str_Full_CAD_integration
                         e.IsConverted = True
                     Case CADViewportControl.CADHintWindowDisplayStatus.NoHints
                         e.StringValue = My.Resources.UI_Strings.str_No_hints
                         e.IsConverted = True
-                    Case CADViewportControl.CADHintWindowDisplayStatus.PartialIntegration
+                    Case CADViewportControl.CADHintWindowDisplayStatus.Partial_CAD_Integration
                         e.StringValue = My.Resources.UI_Strings.str_Partial_CAD_integration
                         e.IsConverted = True
                 End Select
@@ -696,16 +706,16 @@ Partial Public Class StromaPropertyGrid
             Case GetType(CADViewportControl.CADHintWindowDisplayStatus)
                 Select Case e.StringValue
                     Case My.Resources.UI_Strings.str_External_hints
-                        e.TypedValue = CADViewportControl.CADHintWindowDisplayStatus.ExternalHints
+                        e.TypedValue = CADViewportControl.CADHintWindowDisplayStatus.External_Hints
                         e.IsConverted = True
                     Case My.Resources.UI_Strings.str_Full_CAD_integration
-                        e.TypedValue = CADViewportControl.CADHintWindowDisplayStatus.FullIntegration
+                        e.TypedValue = CADViewportControl.CADHintWindowDisplayStatus.Full_CAD_Integration
                         e.IsConverted = True
                     Case My.Resources.UI_Strings.str_No_hints
                         e.TypedValue = CADViewportControl.CADHintWindowDisplayStatus.NoHints
                         e.IsConverted = True
                     Case My.Resources.UI_Strings.str_Partial_CAD_integration
-                        e.TypedValue = CADViewportControl.CADHintWindowDisplayStatus.PartialIntegration
+                        e.TypedValue = CADViewportControl.CADHintWindowDisplayStatus.Partial_CAD_Integration
                         e.IsConverted = True
                 End Select
                 Return
@@ -946,7 +956,7 @@ Partial Public Class StromaPropertyGrid
         ' This second Select runs after the type-based one. For the compass location property, a
         ' list set here replaces any list chosen by type above.
         Select Case e.PropertyName
-            Case PropertyNames.SectionRenderer2D_Compass_Location
+            Case PlanViewItem.COMPASS_LOCATION_PROPERTY_IDENTIFIER
                 ' Only a BlockModelDisplayParameters target supplies its own list. For any other
                 ' target, or when getValueDescriptions is Nothing, the type-based list stays in
                 ' place.

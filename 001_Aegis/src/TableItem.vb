@@ -11,6 +11,18 @@ Public MustInherit Class TableItem
     Inherits ReportItemWithContext
     Implements IDrawsStringItem
 
+    ''' <summary>A table in Arial 8 with black grid lines on white rows, measured before it is first drawn.</summary>
+    Protected Sub New()
+        _font = New Font("Arial", 8.0F)
+        _defaultFormat = New StringFormat()
+        _fontScale = 1
+        _gridlineWidth = 1
+        _gridlineColor = Color.Black
+        _rowBackground = Color.White
+        _alternatingRowBackground = Color.White
+        _measureRequired = True
+    End Sub
+
 #Region "Member Variables"
 
     Protected _measureRequired As Boolean

@@ -11,6 +11,23 @@ Public Class TextItem
     Inherits ReportItemWithContext
     Implements IDrawsStringItem
 
+    ''' <summary>An empty text in black Arial 10, left aligned at the top, with no border.</summary>
+    Public Sub New()
+        _symbolResolver = New SymbolResolver(False) With {.Text = String.Empty}
+        _format = New StringFormat()
+        _verticalAlignment = VisualStyles.VerticalAlignment.Top
+        _textColor = Color.Black
+        _font = New Font("Arial", 10.0F)
+        _fontScale = 1
+        _borderWidth = 0
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As System.IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
     Private _symbolResolver As SymbolResolver
     Private _format As StringFormat
     Private _verticalAlignment As VisualStyles.VerticalAlignment

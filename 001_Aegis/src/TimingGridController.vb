@@ -114,7 +114,7 @@ Public Class TimingGridController
 
     Public ReadOnly Property isUnitsMetric As Boolean
         Get
-            Return DisplaySettings.Units = GridUnits.unMetric
+            Return DisplaySettings.Units = GridUnits.Metric
         End Get
     End Property
 
@@ -122,7 +122,7 @@ Public Class TimingGridController
 
     Public ReadOnly Property isUnitsImperial As Boolean
         Get
-            Return DisplaySettings.Units = GridUnits.unImperial
+            Return DisplaySettings.Units = GridUnits.Imperial
         End Get
     End Property
 
@@ -130,7 +130,7 @@ Public Class TimingGridController
 
     Public ReadOnly Property isUnitsProject As Boolean
         Get
-            Return DisplaySettings.Units = GridUnits.unProject
+            Return DisplaySettings.Units = GridUnits.Project
         End Get
     End Property
 

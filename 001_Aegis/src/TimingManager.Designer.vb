@@ -140,12 +140,12 @@ Partial Class TimingManager
         resources.ApplyResources(Me.ButtonItem3, "ButtonItem3")
         Me.ButtonItem3.AutoExpandOnClick = True
         Me.ButtonItem3.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.ButtonItem3.Image = My.Resources.Images_24_bit.time_32x32
+        Me.ButtonItem3.Image = My.Resources.time_32x32
         Me.ButtonItem3.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.ButtonItem3.Name = "ButtonItem3"
         Me.ButtonItem3.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.btn_time_by_hole, Me.btn_time_by_charge, Me.btn_time_by_priming_point})
         Me.ButtonItem3.SubItemsExpandWidth = 14
-        Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItem3, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonItem3.SuperTooltip"), resources.GetString("ButtonItem3.SuperTooltip1"), resources.GetString("ButtonItem3.SuperTooltip2"), CType(resources.GetObject("ButtonItem3.SuperTooltip3"), System.Drawing.Image), My.Resources.Images_24_bit.info_16x16, CType(resources.GetObject("ButtonItem3.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.ButtonItem3, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("ButtonItem3.SuperTooltip"), resources.GetString("ButtonItem3.SuperTooltip1"), resources.GetString("ButtonItem3.SuperTooltip2"), CType(resources.GetObject("ButtonItem3.SuperTooltip3"), System.Drawing.Image), My.Resources.info_16x16, CType(resources.GetObject("ButtonItem3.SuperTooltip4"), DevComponents.DotNetBar.eTooltipColor)))
         '
         'btn_time_by_hole
         '
@@ -170,7 +170,7 @@ Partial Class TimingManager
         '
         resources.ApplyResources(Me.btn_undo, "btn_undo")
         Me.btn_undo.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.btn_undo.Image = My.Resources.Images_24_bit.undo_32x32
+        Me.btn_undo.Image = My.Resources.undo_32x32
         Me.btn_undo.Name = "btn_undo"
         Me.btn_undo.SubItemsExpandWidth = 14
         Me.SuperTooltip1.SetSuperTooltip(Me.btn_undo, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("btn_undo.SuperTooltip"), resources.GetString("btn_undo.SuperTooltip1"), resources.GetString("btn_undo.SuperTooltip2"), CType(resources.GetObject("btn_undo.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("btn_undo.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("btn_undo.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
@@ -179,7 +179,7 @@ Partial Class TimingManager
         '
         resources.ApplyResources(Me.btn_redo, "btn_redo")
         Me.btn_redo.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.btn_redo.Image = My.Resources.Images_24_bit.redo_32x32
+        Me.btn_redo.Image = My.Resources.redo_32x32
         Me.btn_redo.Name = "btn_redo"
         Me.btn_redo.SubItemsExpandWidth = 14
         Me.SuperTooltip1.SetSuperTooltip(Me.btn_redo, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("btn_redo.SuperTooltip"), resources.GetString("btn_redo.SuperTooltip1"), resources.GetString("btn_redo.SuperTooltip2"), CType(resources.GetObject("btn_redo.SuperTooltip3"), System.Drawing.Image), CType(resources.GetObject("btn_redo.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("btn_redo.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
@@ -556,7 +556,7 @@ Partial Class TimingManager
         TimingGridSettings1_TimingGridSettings.ShowHoleLengthColumn = False
         TimingGridSettings1_TimingGridSettings.ShowSlotHoleColumn = False
         TimingGridSettings1_TimingGridSettings.ShowTrailingZeros = False
-        TimingGridSettings1_TimingGridSettings.Units = CalteNor.AwesomeGridEnumerations.GridUnits.Meters
+        TimingGridSettings1_TimingGridSettings.Units = CalteNor.AwesomeGridEnumerations.GridUnits.Metric
         ControlInteractionObject1_TimingGridController.DisplaySettings = TimingGridSettings1_TimingGridSettings
         ControlInteractionObject1_TimingGridController.InteractionObject = Nothing
         Me.TimingGrid.DataBindings.Add(New System.Windows.Forms.Binding("LevelOfDetail", ControlInteractionObject1_TimingGridController, "TimingEntryMode", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
@@ -680,7 +680,7 @@ Partial Class TimingManager
         '
         resources.ApplyResources(Me.ButtonItem1, "ButtonItem1")
         Me.ButtonItem1.AutoExpandOnClick = True
-        Me.ButtonItem1.Image = My.Resources.Images_24_bit.plane_32x32
+        Me.ButtonItem1.Image = My.Resources.plane_32x32
         Me.ButtonItem1.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.ButtonItem1.Name = "ButtonItem1"
         Me.ButtonItem1.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.btn_realistic_view, Me.btn_relative_view, Me.btn_relative_hole_view})
@@ -712,7 +712,7 @@ Partial Class TimingManager
         Me.btn_show_view_grid.AutoCheckOnClick = True
         Me.btn_show_view_grid.BeginGroup = True
         Me.btn_show_view_grid.Enabled = False
-        Me.btn_show_view_grid.Image = My.Resources.Images_24_bit.grid_32x32
+        Me.btn_show_view_grid.Image = My.Resources.grid_32x32
         Me.btn_show_view_grid.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_show_view_grid.Name = "btn_show_view_grid"
         Me.btn_show_view_grid.SubItemsExpandWidth = 14
@@ -761,7 +761,7 @@ Partial Class TimingManager
         'btn_show_wireframes
         '
         resources.ApplyResources(Me.btn_show_wireframes, "btn_show_wireframes")
-        Me.btn_show_wireframes.Image = My.Resources.Images_24_bit.mesh_select_32x32
+        Me.btn_show_wireframes.Image = My.Resources.mesh_select_32x32
         Me.btn_show_wireframes.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_show_wireframes.Name = "btn_show_wireframes"
         Me.btn_show_wireframes.SubItemsExpandWidth = 14
@@ -771,7 +771,7 @@ Partial Class TimingManager
         '
         resources.ApplyResources(Me.btn_view_settings, "btn_view_settings")
         Me.btn_view_settings.BeginGroup = True
-        Me.btn_view_settings.Image = My.Resources.Images_24_bit.settings_options_24x24
+        Me.btn_view_settings.Image = My.Resources.settings_options_24x24
         Me.btn_view_settings.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_view_settings.Name = "btn_view_settings"
         Me.btn_view_settings.SubItemsExpandWidth = 14
@@ -902,7 +902,7 @@ Partial Class TimingManager
         '
         resources.ApplyResources(Me.btn_timing_table_settings, "btn_timing_table_settings")
         Me.btn_timing_table_settings.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.btn_timing_table_settings.Image = My.Resources.Images_24_bit.settings_options_24x24
+        Me.btn_timing_table_settings.Image = My.Resources.settings_options_24x24
         Me.btn_timing_table_settings.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_timing_table_settings.Name = "btn_timing_table_settings"
         Me.btn_timing_table_settings.SubItemsExpandWidth = 14

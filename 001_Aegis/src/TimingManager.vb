@@ -312,7 +312,7 @@ Partial Public Class TimingManager
 
 #Region "Properties"
 
-    Public ReadOnly Property BottomRight As System.Drawing.Point
+    Public ReadOnly Property BottomRight As System.Drawing.Point Implements IParentForm.BottomRight
         Get
             Return New System.Drawing.Point(Me.Right, Me.Bottom)
         End Get

@@ -163,7 +163,7 @@ Public Class SmallCopyMenuButtonItem : Inherits ButtonItem
     ''' </summary>
     Public WriteOnly Property TooltipText As String
         Set(ByVal value As String)
-            SuperTooltip.SetSuperTooltip(Me, New SuperTooltipInfo(My.Resources.UI_Strings.str_Copy, "", value, My.Resources.az.clipboard_copy_32x32, Nothing, eTooltipColor.Gray))
+            SuperTooltip.SetSuperTooltip(Me, New SuperTooltipInfo(My.Resources.UI_Strings.str_Copy, "", value, My.Resources.clipboard_copy_32x32, Nothing, eTooltipColor.Gray))
         End Set
     End Property
 
@@ -203,7 +203,7 @@ Public Class SmallCopyMenuButtonItem : Inherits ButtonItem
                 _UseSuperTooltip = value
                 If _UseSuperTooltip Then
                     'first set SuperTooltip
-                    SuperTooltip.SetSuperTooltip(Me, New SuperTooltipInfo(My.Resources.UI_Strings.str_Copy, "", My.Resources.UI_Strings.str_Allows_the_user_to_copy_all_of_the_input, My.Resources.az.clipboard_copy_32x32, Nothing, eTooltipColor.Gray))
+                    SuperTooltip.SetSuperTooltip(Me, New SuperTooltipInfo(My.Resources.UI_Strings.str_Copy, "", My.Resources.UI_Strings.str_Allows_the_user_to_copy_all_of_the_input, My.Resources.clipboard_copy_32x32, Nothing, eTooltipColor.Gray))
                 Else
                     ' Detach the rich tooltip before falling back to plain Tooltip text, so only
                     ' the plain text stays attached.
@@ -291,7 +291,7 @@ Public Class SmallClearButtonItem : Inherits ButtonItem
                 _UseSuperTooltip = value
                 If _UseSuperTooltip Then
                     'first set SuperTooltip
-                    SuperTooltip.SetSuperTooltip(Me, New SuperTooltipInfo(My.Resources.UI_Strings.str_Clear, "", _TooltipText, My.Resources.az.erase_32x32, Nothing, eTooltipColor.Gray))
+                    SuperTooltip.SetSuperTooltip(Me, New SuperTooltipInfo(My.Resources.UI_Strings.str_Clear, "", _TooltipText, My.Resources.erase_32x32, Nothing, eTooltipColor.Gray))
                 Else
                     ' Remove the rich tooltip first, then set the plain text, so only one tooltip
                     ' stays attached.

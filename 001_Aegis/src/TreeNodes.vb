@@ -193,7 +193,7 @@ Public Class PointAssetNode
             Dim ra_removeGroup = New ISupportsActions.Action(RemoveGroupCommand, RemoveGroupCommand, False, BitmapExtensions.GetMenuImage(Nothing, AllowCommands), inGroup AndAlso AllowCommands, True) With {.GroupName = My.Resources.UI_Strings.str_Edit1}
 
             ' Viewing properties stays enabled in read-only mode because it changes nothing.
-            Dim ra_viewProperties = New ISupportsActions.Action(ViewPropertiesCommand, ViewPropertiesCommand, False, My.Resources.Icons.info_16x16, True, False) With {.GroupName = My.Resources.UI_Strings.str_View4}
+            Dim ra_viewProperties = New ISupportsActions.Action(ViewPropertiesCommand, ViewPropertiesCommand, False, My.Resources.info_16x16, True, False) With {.GroupName = My.Resources.UI_Strings.str_View4}
 
             Return New ISupportsActions.Action() {ra_group, ra_removeGroup, ra_viewProperties}
         End Get

@@ -69,9 +69,9 @@ Partial Public Class UnitChargeCalculatorView
     End Sub
 
     ''' <summary>
-    ''' Only the button image is reset here. The figure itself is not told to pause.
+    ''' Runs when the figure's playback ends: only the button image is reset. The figure itself is not told to pause.
     ''' </summary>
-    Private Sub PauseFigureAnimation()
+    Private Sub PauseFigureAnimation() Handles UnitChargeFigure1.PlaybackEnded
         btn_play.Image = My.Resources.action_play_20x20
     End Sub
 

@@ -134,13 +134,13 @@ Partial Public Class UnitChargeCalculatorView
         ' reaches it only if something passes it on again.
         cbo_explosive.Initialize(_global.ActiveRepository.Explosives.Items, DisplayBaseUnits)
         ' The handler is attached after Initialize, so any selection change made while the list is
-        ' filled does not reach cbo_explosive_changed. Nothing removes it, so each further call to
+        ' filled does not reach cbo_explosives_SelectedIndexChanged. Nothing removes it, so each further call to
         ' this method adds another subscription and the handler then runs once per subscription.
-        AddHandler cbo_explosive.SelectedIndexChanged, AddressOf cbo_explosive_changed
+        AddHandler cbo_explosive.SelectedIndexChanged, AddressOf cbo_explosives_SelectedIndexChanged
         cbo_rock.Initialize(_global.ActiveRepository.Rocks.Items, DisplayBaseUnits)
         ' This rock handler follows the same rule: it is attached after the list is filled and is
         ' added again on every call.
-        AddHandler cbo_rock.SelectedIndexChanged, AddressOf cbo_rock_Selected
+        AddHandler cbo_rock.SelectedIndexChanged, AddressOf cbo_rock_SelectedIndexChanged
         #End Region
     End Sub
 

@@ -50,7 +50,7 @@ Public Class VODBestFitManager
 
         'Create a list of points for the fitter
         Dim vodPoints As New List(Of Point2)
-        For Each data In explosive.ChargeDiameters
+        For Each data As ExplosiveChargeDiameter In explosive.ChargeDiameters
             ' Points with a non-positive diameter or velocity are left out of the fit.
             If data.ChargeDiameter <= 0 OrElse data.DetonationVelocity <= 0 Then
                 Continue For

@@ -281,6 +281,10 @@ Partial Public Class VODListItemObject
     Public Const PI_VODPARAMETER = NameOf(VODParameter)
     Public Const PI_NAME = NameOf(Name)
 
+    Public Sub New(vodParameter As VODParameters)
+        _VODParameter = vodParameter
+    End Sub
+
     Public Property EmptyVODParameterName As String
         Get
             Return _EmptyVODParameterName

@@ -217,7 +217,7 @@ Partial Class VODParametersForm
         '
         Me.btn_copy_values_up.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
         Me.btn_copy_values_up.ColorTable = DevComponents.DotNetBar.eButtonColor.Orange
-        Me.btn_copy_values_up.Image = My.Resources.Icons.document_up_16x16
+        Me.btn_copy_values_up.Image = My.Resources.document_up_16x16
         resources.ApplyResources(Me.btn_copy_values_up, "btn_copy_values_up")
         Me.btn_copy_values_up.Name = "btn_copy_values_up"
         Me.btn_copy_values_up.Style = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
@@ -250,7 +250,7 @@ Partial Class VODParametersForm
         '
         Me.lbl_warning_vod.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
         resources.ApplyResources(Me.lbl_warning_vod, "lbl_warning_vod")
-        Me.lbl_warning_vod.Image = My.Resources.Icons.warning_48x48
+        Me.lbl_warning_vod.Image = My.Resources.warning_48x48
         Me.lbl_warning_vod.Name = "lbl_warning_vod"
         Me.lbl_warning_vod.WordWrap = True
         '
@@ -261,7 +261,7 @@ Partial Class VODParametersForm
         '
         Me.lbl_warning_charge_diameters.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
         resources.ApplyResources(Me.lbl_warning_charge_diameters, "lbl_warning_charge_diameters")
-        Me.lbl_warning_charge_diameters.Image = My.Resources.Icons.warning_48x48
+        Me.lbl_warning_charge_diameters.Image = My.Resources.warning_48x48
         Me.lbl_warning_charge_diameters.Name = "lbl_warning_charge_diameters"
         Me.lbl_warning_charge_diameters.WordWrap = True
         '

@@ -203,7 +203,7 @@ Partial Class VODPatternCalculatorForm
         Me.dui_max_manufactured_bie.LeaveSpaceForPushButton = False
         resources.ApplyResources(Me.dui_max_manufactured_bie, "dui_max_manufactured_bie")
         Me.dui_max_manufactured_bie.Name = "dui_max_manufactured_bie"
-        Me.dui_max_manufactured_bie.NumberOfSignificantDigits = 3
+        Me.dui_max_manufactured_bie.DisplayedDigits = 3
         Me.dui_max_manufactured_bie.PushButtonEnabled = True
         Me.dui_max_manufactured_bie.PushButtonImage = Nothing
         Me.dui_max_manufactured_bie.TabStop = False
@@ -219,7 +219,7 @@ Partial Class VODPatternCalculatorForm
         Me.dui_max_manufactured_dp.LeaveSpaceForPushButton = False
         resources.ApplyResources(Me.dui_max_manufactured_dp, "dui_max_manufactured_dp")
         Me.dui_max_manufactured_dp.Name = "dui_max_manufactured_dp"
-        Me.dui_max_manufactured_dp.NumberOfSignificantDigits = 3
+        Me.dui_max_manufactured_dp.DisplayedDigits = 3
         Me.dui_max_manufactured_dp.PushButtonEnabled = True
         Me.dui_max_manufactured_dp.PushButtonImage = Nothing
         Me.dui_max_manufactured_dp.TabStop = False
@@ -235,7 +235,7 @@ Partial Class VODPatternCalculatorForm
         Me.dui_max_manufactured_vod.LeaveSpaceForPushButton = False
         resources.ApplyResources(Me.dui_max_manufactured_vod, "dui_max_manufactured_vod")
         Me.dui_max_manufactured_vod.Name = "dui_max_manufactured_vod"
-        Me.dui_max_manufactured_vod.NumberOfSignificantDigits = 3
+        Me.dui_max_manufactured_vod.DisplayedDigits = 3
         Me.dui_max_manufactured_vod.PushButtonEnabled = True
         Me.dui_max_manufactured_vod.PushButtonImage = Nothing
         Me.dui_max_manufactured_vod.TabStop = False
@@ -270,7 +270,7 @@ Partial Class VODPatternCalculatorForm
         Me.dui_max_manufactured_diameter.LeaveSpaceForPushButton = False
         resources.ApplyResources(Me.dui_max_manufactured_diameter, "dui_max_manufactured_diameter")
         Me.dui_max_manufactured_diameter.Name = "dui_max_manufactured_diameter"
-        Me.dui_max_manufactured_diameter.NumberOfSignificantDigits = 3
+        Me.dui_max_manufactured_diameter.DisplayedDigits = 3
         Me.dui_max_manufactured_diameter.PushButtonEnabled = True
         Me.dui_max_manufactured_diameter.PushButtonImage = Nothing
         Me.dui_max_manufactured_diameter.TabStop = False
@@ -330,7 +330,7 @@ Partial Class VODPatternCalculatorForm
         Me.dui_min_manufactured_vod.LeaveSpaceForPushButton = False
         resources.ApplyResources(Me.dui_min_manufactured_vod, "dui_min_manufactured_vod")
         Me.dui_min_manufactured_vod.Name = "dui_min_manufactured_vod"
-        Me.dui_min_manufactured_vod.NumberOfSignificantDigits = 3
+        Me.dui_min_manufactured_vod.DisplayedDigits = 3
         Me.dui_min_manufactured_vod.PushButtonEnabled = True
         Me.dui_min_manufactured_vod.PushButtonImage = Nothing
         Me.dui_min_manufactured_vod.TabStop = False
@@ -366,7 +366,7 @@ Partial Class VODPatternCalculatorForm
         Me.dui_min_manufactured_diameter.LeaveSpaceForPushButton = False
         resources.ApplyResources(Me.dui_min_manufactured_diameter, "dui_min_manufactured_diameter")
         Me.dui_min_manufactured_diameter.Name = "dui_min_manufactured_diameter"
-        Me.dui_min_manufactured_diameter.NumberOfSignificantDigits = 3
+        Me.dui_min_manufactured_diameter.DisplayedDigits = 3
         Me.dui_min_manufactured_diameter.PushButtonEnabled = True
         Me.dui_min_manufactured_diameter.PushButtonImage = Nothing
         Me.dui_min_manufactured_diameter.TabStop = False
@@ -457,7 +457,7 @@ Partial Class VODPatternCalculatorForm
         Me.dui_design_re.LeaveSpaceForPushButton = False
         resources.ApplyResources(Me.dui_design_re, "dui_design_re")
         Me.dui_design_re.Name = "dui_design_re"
-        Me.dui_design_re.NumberOfSignificantDigits = 3
+        Me.dui_design_re.DisplayedDigits = 3
         Me.dui_design_re.PushButtonEnabled = True
         Me.dui_design_re.PushButtonImage = Nothing
         Me.dui_design_re.TabStop = False
@@ -473,7 +473,7 @@ Partial Class VODPatternCalculatorForm
         Me.dui_design_vod.LeaveSpaceForPushButton = False
         resources.ApplyResources(Me.dui_design_vod, "dui_design_vod")
         Me.dui_design_vod.Name = "dui_design_vod"
-        Me.dui_design_vod.NumberOfSignificantDigits = 3
+        Me.dui_design_vod.DisplayedDigits = 3
         Me.dui_design_vod.PushButtonEnabled = True
         Me.dui_design_vod.PushButtonImage = Nothing
         Me.dui_design_vod.TabStop = False
@@ -489,7 +489,7 @@ Partial Class VODPatternCalculatorForm
         Me.dui_design_dp.LeaveSpaceForPushButton = False
         resources.ApplyResources(Me.dui_design_dp, "dui_design_dp")
         Me.dui_design_dp.Name = "dui_design_dp"
-        Me.dui_design_dp.NumberOfSignificantDigits = 3
+        Me.dui_design_dp.DisplayedDigits = 3
         Me.dui_design_dp.PushButtonEnabled = True
         Me.dui_design_dp.PushButtonImage = Nothing
         Me.dui_design_dp.TabStop = False
@@ -505,7 +505,7 @@ Partial Class VODPatternCalculatorForm
         Me.dui_design_bie.LeaveSpaceForPushButton = False
         resources.ApplyResources(Me.dui_design_bie, "dui_design_bie")
         Me.dui_design_bie.Name = "dui_design_bie"
-        Me.dui_design_bie.NumberOfSignificantDigits = 3
+        Me.dui_design_bie.DisplayedDigits = 3
         Me.dui_design_bie.PushButtonEnabled = True
         Me.dui_design_bie.PushButtonImage = Nothing
         Me.dui_design_bie.TabStop = False
@@ -585,7 +585,7 @@ Partial Class VODPatternCalculatorForm
         resources.ApplyResources(Me.dui_rbs, "dui_rbs")
         Me.dui_rbs.MinBaseValue = 0R
         Me.dui_rbs.Name = "dui_rbs"
-        Me.dui_rbs.NumberOfSignificantDigits = 3
+        Me.dui_rbs.DisplayedDigits = 3
         Me.dui_rbs.PushButtonEnabled = True
         Me.dui_rbs.PushButtonImage = Nothing
         Me.dui_rbs.ShowRequiredInputHighlight = True
@@ -603,7 +603,7 @@ Partial Class VODPatternCalculatorForm
         resources.ApplyResources(Me.dui_rws, "dui_rws")
         Me.dui_rws.MinBaseValue = 0R
         Me.dui_rws.Name = "dui_rws"
-        Me.dui_rws.NumberOfSignificantDigits = 3
+        Me.dui_rws.DisplayedDigits = 3
         Me.dui_rws.PushButtonEnabled = True
         Me.dui_rws.PushButtonImage = Nothing
         Me.dui_rws.ShowRequiredInputHighlight = True
@@ -621,7 +621,7 @@ Partial Class VODPatternCalculatorForm
         resources.ApplyResources(Me.dui_thermochemical_energy, "dui_thermochemical_energy")
         Me.dui_thermochemical_energy.MinBaseValue = 0R
         Me.dui_thermochemical_energy.Name = "dui_thermochemical_energy"
-        Me.dui_thermochemical_energy.NumberOfSignificantDigits = 3
+        Me.dui_thermochemical_energy.DisplayedDigits = 3
         Me.dui_thermochemical_energy.PushButtonEnabled = True
         Me.dui_thermochemical_energy.PushButtonImage = Nothing
         Me.dui_thermochemical_energy.ShowRequiredInputHighlight = True
@@ -639,7 +639,7 @@ Partial Class VODPatternCalculatorForm
         resources.ApplyResources(Me.dui_density, "dui_density")
         Me.dui_density.MinBaseValue = 0R
         Me.dui_density.Name = "dui_density"
-        Me.dui_density.NumberOfSignificantDigits = 3
+        Me.dui_density.DisplayedDigits = 3
         Me.dui_density.PushButtonEnabled = True
         Me.dui_density.PushButtonImage = Nothing
         Me.dui_density.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.NaN
@@ -727,7 +727,7 @@ Partial Class VODPatternCalculatorForm
         resources.ApplyResources(Me.dui_design_charge_diameter, "dui_design_charge_diameter")
         Me.dui_design_charge_diameter.MinBaseValue = 0R
         Me.dui_design_charge_diameter.Name = "dui_design_charge_diameter"
-        Me.dui_design_charge_diameter.NumberOfSignificantDigits = 3
+        Me.dui_design_charge_diameter.DisplayedDigits = 3
         Me.dui_design_charge_diameter.PushButtonEnabled = True
         Me.dui_design_charge_diameter.PushButtonImage = Nothing
         Me.dui_design_charge_diameter.WhenUserEntersEmptyValue = CalteNor.DoubleUnitInput3.EmptyStateValue.NaN

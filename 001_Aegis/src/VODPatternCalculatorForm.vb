@@ -319,24 +319,24 @@ Partial Public Class VODPatternCalculatorForm
         Controller.IncreaseDecimalDigits()
         ' The controller owns the digit count. The form only applies the new count after the
         ' controller has changed it.
-        Me.ChangeNumberOfDecimals(Controller.NumDecimalDigits)
+        ControlExtensions.ChangeNumberOfDecimals(Me, Controller.NumDecimalDigits)
     End Sub
 
     Private Sub btn_decrease_decimals_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_decrease_digits.Click
         Controller.DecreaseDecimalDigits()
         ' A decrease follows the same path: the controller changes first, then the form applies
         ' the controller's count.
-        Me.ChangeNumberOfDecimals(Controller.NumDecimalDigits)
+        ControlExtensions.ChangeNumberOfDecimals(Me, Controller.NumDecimalDigits)
     End Sub
 
     Private Sub btn_show_trailing_zeros_checked_changed(ByVal sender As Object, ByVal e As EventArgs) Handles btn_options.ShowTrailingZerosCheckedChanged
-        Me.ShowTrailingZeros(btn_options.ShowTrailingZeroesChecked)
+        ControlExtensions.ShowTrailingZeros(Me, btn_options.ShowTrailingZeroesChecked)
     End Sub
 
     Private Sub SettingsButtonUnitSelectionChanged(e As EventArgs) Handles btn_options.MetricUnitsClick, btn_options.ImperialUnitsClick, btn_options.ProjectUnitsClick, btn_options.ControlSpecificUnitsClick
         Units = btn_options.Units
         ' Per-control unit selectors appear only in control-specific (v_basic) mode.
-        Me.ShowUnitSelectors(Units = UnitEnumerations.DisplayUnitType.v_basic)
+        ControlExtensions.ShowUnitSelectors(Me, Units = UnitEnumerations.DisplayUnitType.v_basic)
         ' Called again because the Units setter skips formatting when the chosen mode equals the
         ' current one.
         UpdateUnitsAndFormatting()

@@ -50,6 +50,11 @@ Public Class AnglePropertyReflector
 
     Protected _axisConverter As UUBase.Converter.AngleTypeConverter
 
+    Public Sub New(ByVal viewer As PropertyViewer, ByVal propertyName As String, ByVal description As String, ByVal converter As UUBase.Converter.AngleTypeConverter)
+        MyBase.New(viewer, propertyName, description)
+        _axisConverter = converter
+    End Sub
+
     Protected Overrides Sub handleViewerPropertyChanged(s As Object, e As System.ComponentModel.PropertyChangedEventArgs)
         MyBase.handleViewerPropertyChanged(s, e)
     End Sub
@@ -92,6 +97,11 @@ Public Class AxisPropertyReflector
     Inherits PropertyReflector
 
     Protected _axisConverter As UUBase.Converter.AxisTypeConverter
+
+    Public Sub New(ByVal viewer As PropertyViewer, ByVal propertyName As String, ByVal description As String, ByVal converter As UUBase.Converter.AxisTypeConverter)
+        MyBase.New(viewer, propertyName, description)
+        _axisConverter = converter
+    End Sub
 
     Protected Overrides Sub handleViewerPropertyChanged(s As Object, e As System.ComponentModel.PropertyChangedEventArgs)
         MyBase.handleViewerPropertyChanged(s, e)

@@ -51,7 +51,7 @@ Partial Class ViewportWithOptions
         Me.CadViewport.HintWindowBackgroundColor = System.Drawing.Color.FromArgb(CType(CType(200, Byte), Integer), CType(CType(220, Byte), Integer), CType(CType(246, Byte), Integer))
         Me.CadViewport.HintWindowTextColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(71, Byte), Integer), CType(CType(85, Byte), Integer))
         Me.CadViewport.Name = "CadViewport"
-        Me.CadViewport.RenderingQuality = UU_CAD.CADViewportControl.CADRenderingQuality.High
+        Me.CadViewport.RenderingQuality = UU_CAD.CADViewportControl.CADRenderingQuality.HighQuality
         Me.CadViewport.SelectionMode = False
         Me.CadViewport.ShowBackfaceAsGray = False
         Me.CadViewport.ShowEdges = True

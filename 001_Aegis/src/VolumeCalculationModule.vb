@@ -190,6 +190,11 @@ Partial Public Class VolumeCalculationModule
     Partial Public Class VolumeMeshes
         Public Property OreMesh As Mesh
         Public Property HostMesh As Mesh
+
+        Public Sub New(oreMesh As Mesh, hostMesh As Mesh)
+            Me.OreMesh = oreMesh
+            Me.HostMesh = hostMesh
+        End Sub
     End Class
 
     Public Class VolumeCalculationResults
@@ -216,6 +221,11 @@ Partial Public Class VolumeCalculationModule
 
         Public ReadOnly Property Message As String
         Public ReadOnly Property Ratio As Double
+
+        Public Sub New(ratio As Double, message As String)
+            Me.Ratio = ratio
+            Me.Message = message
+        End Sub
     End Class
 
     Public Delegate Sub ProgressEventHandler(sender As Object, e As ProgressEventArgs)

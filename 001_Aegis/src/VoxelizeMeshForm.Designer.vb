@@ -111,14 +111,14 @@ Partial Class VoxelizeMeshForm
         Me.cvp_original.CancelContextMenuItemVisible = False
         Me.cvp_original.CursorAnnotation = Nothing
         Me.cvp_original.DisplayBaseUnits = True
-        Me.cvp_original.DisplayHints = UU_CAD.CADViewportControl.CADHintWindowDisplayStatus.Both
+        Me.cvp_original.DisplayHints = UU_CAD.CADViewportControl.CADHintWindowDisplayStatus.Full_CAD_Integration
         Me.cvp_original.DrawArrowHead = False
         Me.cvp_original.DrawSurface = True
         Me.cvp_original.ErrorMessage = Nothing
         Me.cvp_original.HintWindowBackgroundColor = System.Drawing.Color.FromArgb(CType(CType(200, Byte), Integer), CType(CType(220, Byte), Integer), CType(CType(246, Byte), Integer))
         Me.cvp_original.HintWindowTextColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(71, Byte), Integer), CType(CType(85, Byte), Integer))
         Me.cvp_original.Name = "cvp_original"
-        Me.cvp_original.RenderingQuality = UU_CAD.CADViewportControl.CADRenderingQuality.High
+        Me.cvp_original.RenderingQuality = UU_CAD.CADViewportControl.CADRenderingQuality.HighQuality
         Me.cvp_original.SelectionMode = False
         Me.cvp_original.ShowBackfaceAsGray = False
         Me.cvp_original.ShowEdges = True
@@ -155,7 +155,7 @@ Partial Class VoxelizeMeshForm
         Me.grid_original.PrimaryGrid.NoRowsText = resources.GetString("grid_original.PrimaryGrid.NoRowsText")
         Me.grid_original.PrimaryGrid.NullString = resources.GetString("grid_original.PrimaryGrid.NullString")
         Me.grid_original.PrimaryGrid.Title.Text = resources.GetString("grid_original.PrimaryGrid.Title.Text")
-        Me.grid_original.Units = CalteNor.AwesomeGridEnumerations.GridUnits.Virtual
+        Me.grid_original.Units = CalteNor.AwesomeGridEnumerations.GridUnits.Project
         '
         'PanelEx1
         '
@@ -182,14 +182,14 @@ Partial Class VoxelizeMeshForm
         Me.cvp_preview.CancelContextMenuItemVisible = False
         Me.cvp_preview.CursorAnnotation = Nothing
         Me.cvp_preview.DisplayBaseUnits = True
-        Me.cvp_preview.DisplayHints = UU_CAD.CADViewportControl.CADHintWindowDisplayStatus.Both
+        Me.cvp_preview.DisplayHints = UU_CAD.CADViewportControl.CADHintWindowDisplayStatus.Full_CAD_Integration
         Me.cvp_preview.DrawArrowHead = False
         Me.cvp_preview.DrawSurface = True
         Me.cvp_preview.ErrorMessage = Nothing
         Me.cvp_preview.HintWindowBackgroundColor = System.Drawing.Color.FromArgb(CType(CType(200, Byte), Integer), CType(CType(220, Byte), Integer), CType(CType(246, Byte), Integer))
         Me.cvp_preview.HintWindowTextColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(71, Byte), Integer), CType(CType(85, Byte), Integer))
         Me.cvp_preview.Name = "cvp_preview"
-        Me.cvp_preview.RenderingQuality = UU_CAD.CADViewportControl.CADRenderingQuality.High
+        Me.cvp_preview.RenderingQuality = UU_CAD.CADViewportControl.CADRenderingQuality.HighQuality
         Me.cvp_preview.SelectionMode = False
         Me.cvp_preview.ShowBackfaceAsGray = False
         Me.cvp_preview.ShowEdges = True
@@ -225,7 +225,7 @@ Partial Class VoxelizeMeshForm
         Me.grid_preview.PrimaryGrid.NoRowsText = resources.GetString("grid_preview.PrimaryGrid.NoRowsText")
         Me.grid_preview.PrimaryGrid.NullString = resources.GetString("grid_preview.PrimaryGrid.NullString")
         Me.grid_preview.PrimaryGrid.Title.Text = resources.GetString("grid_preview.PrimaryGrid.Title.Text")
-        Me.grid_preview.Units = CalteNor.AwesomeGridEnumerations.GridUnits.Virtual
+        Me.grid_preview.Units = CalteNor.AwesomeGridEnumerations.GridUnits.Project
         '
         'panel_ok
         '
@@ -295,7 +295,7 @@ Partial Class VoxelizeMeshForm
         Me.dui_voxel_edge_length.LeaveSpaceForPushButton = False
         Me.dui_voxel_edge_length.MinBaseValue = 0.0R
         Me.dui_voxel_edge_length.Name = "dui_voxel_edge_length"
-        Me.dui_voxel_edge_length.NumberOfSignificantDigits = 0
+        Me.dui_voxel_edge_length.DisplayedDigits = 0
         Me.dui_voxel_edge_length.PushButtonChecked = True
         Me.dui_voxel_edge_length.PushButtonEnabled = True
         Me.dui_voxel_edge_length.PushButtonImage = CType(resources.GetObject("dui_voxel_edge_length.PushButtonImage"), System.Drawing.Image)
@@ -368,7 +368,7 @@ Partial Class VoxelizeMeshForm
         '
         resources.ApplyResources(Me.ButtonItem1, "ButtonItem1")
         Me.ButtonItem1.AutoExpandOnClick = True
-        Me.ButtonItem1.Image = Global.Aegis.My.Resources.Assets.settings_options_16x16
+        Me.ButtonItem1.Image = Global.Aegis.My.Resources.settings_options_16x16
         Me.ButtonItem1.Name = "ButtonItem1"
         Me.ButtonItem1.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.bi_backfaces_grey, Me.bi_show_triangles})
         '

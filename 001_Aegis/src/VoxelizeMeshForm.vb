@@ -10,6 +10,27 @@ Public Class VoxelizeMeshForm
     Private _configKey1 As String
     Private _configKey2 As String
 
+    ''' <summary>Voxelizes the mesh; OK adds the result to the project (and removes the mesh unless it is kept).</summary>
+    Public Sub New(globalSettings As GlobalSettings, mesh As AegisMesh)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _configKey1 = NameOf(VoxelizeMeshForm) & ".ShowBackfacesGrey"
+        _configKey2 = NameOf(VoxelizeMeshForm) & ".ShowEdges"
+        _voxelizer = New VoxelizeMeshController(_global.ActiveProject, mesh)
+        AddHandler _voxelizer.VoxelizationFinished, AddressOf onVoxFinished
+        AddHandler _voxelizer.VoxelizationFailed, AddressOf onVoxFailed
+        AddHandler _voxelizer.ProgressUpdated, AddressOf vox_progressUpdated
+        SettingsLoad()
+        defineUnitInputs()
+        FormUI_DataBindings()
+        setupMeshCanvasProperties(cvp_original)
+        setupMeshCanvasProperties(cvp_preview)
+        populateMeshSummaryGrid(grid_original, mesh)
+        populateMeshSummaryGrid(grid_preview, Nothing)
+        busyUI(False)
+        btn_ok.Enabled = False
+    End Sub
+
 #Region "Private methods and functions"
 
     Private Sub populateMeshSummaryGrid(grid As CalteNor.AwesomeSupergrid, mesh As UU_CAD.CADMesh)
@@ -35,7 +56,7 @@ Public Class VoxelizeMeshForm
     End Sub
 
     Private Sub defineUnitInputs()
-        dui_voxel_edge_length.Initialize(New UUBase.Common.Math.Units.LengthConverter(1), 1, 3, _global.ActiveProject.Metric, 3) '' DANGER Cannot be larger than 3!!!!
+        ControlExtensions.Initialize(dui_voxel_edge_length, New UUBase.Common.Math.Units.LengthConverter(1), 1, 3, _global.ActiveProject.Metric, 3) '' DANGER Cannot be larger than 3!!!!
         ' Raises the designer's minimum of 0.0, so a zero edge length is not accepted.
         dui_voxel_edge_length.MinBaseValue = 0.001
         ii_relax_iterations.MinValue = 0

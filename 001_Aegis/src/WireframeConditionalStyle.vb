@@ -41,6 +41,24 @@ Public Class WireframeConditionalStyle
     End Set
   End Property
 
+  Public Sub New()
+  End Sub
+
+  ''' <summary>
+  ''' The style of the meshes of one type: its criterion selects them, the slice is drawn with the style
+  ''' given, or with the mesh's own report style where useMeshReportStyle is set.
+  ''' </summary>
+  Public Sub New(type As AegisMesh.MeshType, style As UUBase.Common.ObjectStyles.PolygonStyle, visible As Boolean, useMeshReportStyle As Boolean)
+    _Criteria = $"AegisMesh.Type = {type}"
+    _sliceVisible = visible
+    _sliceStyle = New Settings.New_Project_Settings.Misc._Settings_Objects.WireframeRenderSettings.PolygonOptions(style, Not useMeshReportStyle)
+  End Sub
+
+  ''' <summary>The meshes of one type outlined in a colour and dash, one unit thick.</summary>
+  Public Sub New(type As AegisMesh.MeshType, color As System.Drawing.Color, dashStyle As System.Drawing.Drawing2D.DashStyle, visible As Boolean)
+    Me.New(type, New UUBase.Common.ObjectStyles.PolygonStyle(New UUBase.Common.ObjectStyles.FillStyle(System.Drawing.Color.Transparent), New UUBase.Common.ObjectStyles.LineStyle2(color, 1, dashStyle), New UUBase.Common.[String].TextLabel(String.Empty, New UUBase.Common.ObjectStyles.TextStyle())), visible, False)
+  End Sub
+
   Public Shared Function BlankStyle() As WireframeConditionalStyle
     Return New WireframeConditionalStyle() With {.Criteria = String.Empty, .SliceVisible = True,
                                                  .SliceStyle = New Settings.New_Project_Settings.Misc._Settings_Objects.WireframeRenderSettings.PolygonOptions(UUBase.Common.ObjectStyles.PolygonStyle.Invisible, False)

@@ -15,6 +15,31 @@ Public Class WireframePropertiesViewModel
 
     Private _mesh As AegisMesh
     Private _originalState As AegisMesh
+
+    ''' <summary>The view of one mesh; the mesh's state now is what Revert goes back to.</summary>
+    Public Sub New(mesh As AegisMesh, isProjectMetric As Boolean)
+        _originalState = New AegisMesh(mesh, mesh.Color, mesh.Id, mesh.SourceFile, mesh.Type) With {.Visible = mesh.Visible, .ReportStyle = mesh.ReportStyle, .DescriptiveTags = mesh.DescriptiveTags.ToList()}
+        _meshName = mesh.Id
+        _visible = mesh.Visible
+        _isTransparent = mesh.IsTransparent
+        _designColor = mesh.Color
+        _meshClassification = mesh.Type
+        _MeshReportStyle = mesh.ReportStyle
+        _IsProjectMetric = isProjectMetric
+        _Volume = mesh.Volume
+        _VolumeString = String.Format("{0:0.###} {1}", If(isProjectMetric, _Volume, _Volume * 35.3146667), If(isProjectMetric, "m³", "ft³"))
+        _ImportDate = mesh.ImportDate.ToString()
+        _SourceFile = mesh.SourceFile
+        _PointCount = mesh.PointCount.ToString()
+        _TriangleCount = mesh.TriangleCount.ToString()
+        Dim box = mesh.BoundingBox
+        If box IsNot Nothing Then
+            _XMin = box.Item1.X : _YMin = box.Item1.Y : _ZMin = box.Item1.Z
+            _XMax = box.Item2.X : _YMax = box.Item2.Y : _ZMax = box.Item2.Z
+        End If
+        _Processed = mesh.Processed
+        _mesh = mesh
+    End Sub
     ''' <summary>
     ''' Name which will appear in layer tree
     ''' </summary>

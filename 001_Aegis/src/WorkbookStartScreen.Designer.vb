@@ -121,7 +121,7 @@ Partial Class WorkbookStartScreen
         resources.ApplyResources(Me.btn_knowledge_base, "btn_knowledge_base")
         Me.btn_knowledge_base.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
         Me.btn_knowledge_base.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
-        Me.btn_knowledge_base.Image = My.Resources.GlobalResources.Knowledgebase_48x48
+        Me.btn_knowledge_base.Image = My.Resources.Resources.Knowledgebase_48x48
         Me.btn_knowledge_base.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_knowledge_base.ImageTextSpacing = 5
         Me.btn_knowledge_base.Name = "btn_knowledge_base"
@@ -133,7 +133,7 @@ Partial Class WorkbookStartScreen
         resources.ApplyResources(Me.btn_unit_charge, "btn_unit_charge")
         Me.btn_unit_charge.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
         Me.btn_unit_charge.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
-        Me.btn_unit_charge.Image = My.Resources.GlobalResources.UnitCharge_48x48
+        Me.btn_unit_charge.Image = My.Resources.Resources.UnitCharge_48x48
         Me.btn_unit_charge.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_unit_charge.ImageTextSpacing = 5
         Me.btn_unit_charge.Name = "btn_unit_charge"
@@ -145,7 +145,7 @@ Partial Class WorkbookStartScreen
         resources.ApplyResources(Me.btn_overlap, "btn_overlap")
         Me.btn_overlap.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
         Me.btn_overlap.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
-        Me.btn_overlap.Image = My.Resources.GlobalResources.Overlap_48x48
+        Me.btn_overlap.Image = My.Resources.Resources.Overlap_48x48
         Me.btn_overlap.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_overlap.ImageTextSpacing = 5
         Me.btn_overlap.Name = "btn_overlap"
@@ -163,7 +163,7 @@ Partial Class WorkbookStartScreen
         resources.ApplyResources(Me.btn_attenuation, "btn_attenuation")
         Me.btn_attenuation.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
         Me.btn_attenuation.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
-        Me.btn_attenuation.Image = My.Resources.GlobalResources.Seismic_48x48
+        Me.btn_attenuation.Image = My.Resources.Resources.Seismic_48x48
         Me.btn_attenuation.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_attenuation.ImageTextSpacing = 5
         Me.btn_attenuation.Name = "btn_attenuation"
@@ -175,7 +175,7 @@ Partial Class WorkbookStartScreen
         resources.ApplyResources(Me.btn_reflection, "btn_reflection")
         Me.btn_reflection.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
         Me.btn_reflection.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
-        Me.btn_reflection.Image = My.Resources.GlobalResources.Stress_48x48
+        Me.btn_reflection.Image = My.Resources.Resources.Stress_48x48
         Me.btn_reflection.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_reflection.ImageTextSpacing = 5
         Me.btn_reflection.Name = "btn_reflection"
@@ -187,7 +187,7 @@ Partial Class WorkbookStartScreen
         resources.ApplyResources(Me.btn_radial_break, "btn_radial_break")
         Me.btn_radial_break.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
         Me.btn_radial_break.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
-        Me.btn_radial_break.Image = My.Resources.GlobalResources.Break_48x48
+        Me.btn_radial_break.Image = My.Resources.Resources.Break_48x48
         Me.btn_radial_break.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_radial_break.ImageTextSpacing = 5
         Me.btn_radial_break.Name = "btn_radial_break"
@@ -199,7 +199,7 @@ Partial Class WorkbookStartScreen
         resources.ApplyResources(Me.btn_blast_design, "btn_blast_design")
         Me.btn_blast_design.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
         Me.btn_blast_design.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
-        Me.btn_blast_design.Image = My.Resources.GlobalResources.Workflow_48x48
+        Me.btn_blast_design.Image = My.Resources.Resources.Workflow_48x48
         Me.btn_blast_design.ImagePosition = DevComponents.DotNetBar.eImagePosition.Top
         Me.btn_blast_design.ImageTextSpacing = 5
         Me.btn_blast_design.Name = "btn_blast_design"

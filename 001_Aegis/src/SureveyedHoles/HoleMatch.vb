@@ -190,6 +190,12 @@ Public Class HoleMatch : Implements INotifyPropertyChangedNotification
     Public Const SURVEYEDHOLE_PROPERTY_IDENTIFIER As String = "SurveyedHole"
     Private m_surveyedHole As Core.Hole
 
+    ''' <summary>A surveyed hole matched with the planned hole it was drilled for; either may be Nothing (not matched).</summary>
+    Public Sub New(surveyedHole As Core.Hole, plannedHole As Core.Hole)
+        m_surveyedHole = surveyedHole
+        m_plannedHole = plannedHole
+    End Sub
+
     ''' <summary>
     ''' 测量手段获得的钻孔
     ''' </summary>

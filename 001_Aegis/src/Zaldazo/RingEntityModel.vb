@@ -26,6 +26,11 @@ Namespace Global.Zaldazo
     End Property
     Private _ringEntity As RingEntity
 
+    ''' <summary>The summary figures of the ring entity.</summary>
+    Public Sub New(ringEntity As RingEntity)
+      Me.RingEntity = ringEntity
+    End Sub
+
     ''' <summary>
     ''' The ReadOnly auto-properties below are written only by Refresh, through their implicit
     ''' backing fields such as _HoleCount. Renaming a property renames its field too.

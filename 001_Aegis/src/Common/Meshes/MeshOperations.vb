@@ -28,9 +28,9 @@ Public NotInheritable Class MeshOperations
       End If
 
       For Each ti In m.triangleIndices
-        Dim p1 As New Point3D(m.points(ti.P1).toDoubles())
-        Dim p2 As New Point3D(m.points(ti.P2).toDoubles())
-        Dim p3 As New Point3D(m.points(ti.P3).toDoubles())
+        Dim p1 As New Point3D(m.points(ti.P1).x, m.points(ti.P1).y, m.points(ti.P1).z)
+        Dim p2 As New Point3D(m.points(ti.P2).x, m.points(ti.P2).y, m.points(ti.P2).z)
+        Dim p3 As New Point3D(m.points(ti.P3).x, m.points(ti.P3).y, m.points(ti.P3).z)
         Dim f As New ThreeDFace(p1, p2, p3)
         ' Only a String Tag becomes the face layer, which later names, colours and groups the
         ' rebuilt mesh.

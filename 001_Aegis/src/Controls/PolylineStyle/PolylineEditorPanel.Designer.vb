@@ -36,9 +36,9 @@ Partial Class PolylineEditorPanel
         'image_warning
         '
         resources.ApplyResources(Me.image_warning, "image_warning")
-        Me.image_warning.Image = Global.Aegis.My.Resources.Shapes.warning_24x24
+        Me.image_warning.Image = Global.Aegis.My.Resources.warning_24x24
         Me.image_warning.Name = "image_warning"
-        Me.SuperTooltip1.SetSuperTooltip(Me.image_warning, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("image_warning.SuperTooltip"), resources.GetString("image_warning.SuperTooltip1"), resources.GetString("image_warning.SuperTooltip2"), Global.Aegis.My.Resources.Shapes.warning_48x48, CType(resources.GetObject("image_warning.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("image_warning.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
+        Me.SuperTooltip1.SetSuperTooltip(Me.image_warning, New DevComponents.DotNetBar.SuperTooltipInfo(resources.GetString("image_warning.SuperTooltip"), resources.GetString("image_warning.SuperTooltip1"), resources.GetString("image_warning.SuperTooltip2"), Global.Aegis.My.Resources.warning_48x48, CType(resources.GetObject("image_warning.SuperTooltip4"), System.Drawing.Image), CType(resources.GetObject("image_warning.SuperTooltip5"), DevComponents.DotNetBar.eTooltipColor)))
         Me.image_warning.TabStop = False
         '
         'lineStyleCombo

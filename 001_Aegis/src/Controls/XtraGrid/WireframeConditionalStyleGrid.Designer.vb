@@ -153,7 +153,7 @@ Partial Class WireframeConditionalStyleGrid
         ' 
         resources.ApplyResources(btn_plus, "btn_plus")
         btn_plus.Id = 0
-        btn_plus.ImageOptions.Image = My.Resources.General.cells_row_add_16x16
+        btn_plus.ImageOptions.Image = My.Resources.cells_row_add_16x16
         btn_plus.ImageOptions.ImageIndex = CType(resources.GetObject("btn_plus.ImageOptions.ImageIndex"), Integer)
         btn_plus.ImageOptions.LargeImageIndex = CType(resources.GetObject("btn_plus.ImageOptions.LargeImageIndex"), Integer)
         btn_plus.ImageOptions.SvgImage = CType(resources.GetObject("btn_plus.ImageOptions.SvgImage"), SvgImage)
@@ -164,7 +164,7 @@ Partial Class WireframeConditionalStyleGrid
         resources.ApplyResources(btn_minus, "btn_minus")
         btn_minus.Enabled = False
         btn_minus.Id = 1
-        btn_minus.ImageOptions.Image = My.Resources.General.cells_row_delete_16x16
+        btn_minus.ImageOptions.Image = My.Resources.cells_row_delete_16x16
         btn_minus.ImageOptions.ImageIndex = CType(resources.GetObject("btn_minus.ImageOptions.ImageIndex"), Integer)
         btn_minus.ImageOptions.LargeImageIndex = CType(resources.GetObject("btn_minus.ImageOptions.LargeImageIndex"), Integer)
         btn_minus.ImageOptions.SvgImage = CType(resources.GetObject("btn_minus.ImageOptions.SvgImage"), SvgImage)
@@ -175,7 +175,7 @@ Partial Class WireframeConditionalStyleGrid
         resources.ApplyResources(btn_up, "btn_up")
         btn_up.Enabled = False
         btn_up.Id = 2
-        btn_up.ImageOptions.Image = My.Resources.General.cells_row_up_16x16
+        btn_up.ImageOptions.Image = My.Resources.cells_row_up_16x16
         btn_up.ImageOptions.ImageIndex = CType(resources.GetObject("btn_up.ImageOptions.ImageIndex"), Integer)
         btn_up.ImageOptions.LargeImageIndex = CType(resources.GetObject("btn_up.ImageOptions.LargeImageIndex"), Integer)
         btn_up.ImageOptions.SvgImage = CType(resources.GetObject("btn_up.ImageOptions.SvgImage"), SvgImage)
@@ -186,7 +186,7 @@ Partial Class WireframeConditionalStyleGrid
         resources.ApplyResources(btn_down, "btn_down")
         btn_down.Enabled = False
         btn_down.Id = 3
-        btn_down.ImageOptions.Image = My.Resources.General.cells_row_down_16x16
+        btn_down.ImageOptions.Image = My.Resources.cells_row_down_16x16
         btn_down.ImageOptions.ImageIndex = CType(resources.GetObject("btn_down.ImageOptions.ImageIndex"), Integer)
         btn_down.ImageOptions.LargeImageIndex = CType(resources.GetObject("btn_down.ImageOptions.LargeImageIndex"), Integer)
         btn_down.ImageOptions.SvgImage = CType(resources.GetObject("btn_down.ImageOptions.SvgImage"), SvgImage)

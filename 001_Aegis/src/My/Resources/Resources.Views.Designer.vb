@@ -10,6 +10,12 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property dist_can_not_be_lt_zero() As String
+            Get
+                Return ResourceManager.GetString("dist_can_not_be_lt_zero", resourceCulture)
+            End Get
+        End Property
+
     End Module
 
 End Namespace

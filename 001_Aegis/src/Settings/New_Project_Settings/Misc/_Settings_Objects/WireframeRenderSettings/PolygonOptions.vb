@@ -17,6 +17,17 @@ Namespace Settings.New_Project_Settings.Misc._Settings_Objects.WireframeRenderSe
 Public Class PolygonOptions
     Implements INotifyPropertyChanged, IBindableObject
 
+    ''' <summary>A default polygon style, which overrides the wireframe's own.</summary>
+    Public Sub New()
+        Me.New(New UUBase.Common.ObjectStyles.PolygonStyle(), True)
+    End Sub
+
+    ''' <summary>The polygon style given, overriding the wireframe's own style or not.</summary>
+    Public Sub New(style As UUBase.Common.ObjectStyles.PolygonStyle, overrideStyle As Boolean)
+        OverriddenPolygonStyle = style
+        _PolygonDisplayMode = If(overrideStyle, DisplayMode.OverrideStyle, DisplayMode.WireframeStyle)
+    End Sub
+
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
     Public Enum DisplayMode

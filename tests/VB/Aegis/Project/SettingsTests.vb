@@ -81,12 +81,12 @@ Namespace Aegis.Project
         <Fact>
         Public Sub AdjacentRingsSettingsAreReadBackFromTheirBinaryLayout()
             Dim settings As New Global.Aegis.AdjacentRingsReportItemDisplaySettings() With {
-                .ShowAdjacentRings = True, .AdjacentRingTolerance = 0.25, .ShowAdjacentRingHoles = True}
+                .ShowAdjacentRings = True, .AdjacentRingTolerance = 0.25, .ShowAdjacentRingHoleLabels = True}
             Dim read As New Global.Aegis.AdjacentRingsReportItemDisplaySettings(
                 RoundTrip(Sub(s) settings.Write(s, Global.calmeZo.Aegis.Base.Version.MostRecent)))
             Assert.True(read.ShowAdjacentRings)
             Assert.Equal(0.25, read.AdjacentRingTolerance)
-            Assert.True(read.ShowAdjacentRingHoles)
+            Assert.True(read.ShowAdjacentRingHoleLabels)
             ' The layout keeps the ring name's place as "not displayed".
             Assert.False(read.ShowAdjacentRingId)
         End Sub
