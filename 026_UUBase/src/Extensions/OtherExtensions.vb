@@ -44,13 +44,21 @@ Namespace Extensions
         ''' </summary>
         <Extension()>
         Public Sub AddNestedPropertyChangedHandlers(source As Object, handler As PropertyChangedEventHandler)
-            AddNested(source, handler, New HashSet(Of Object)(New SameObject()))
+            SetNested(source, handler, True, New HashSet(Of Object)(New SameObject()))
         End Sub
 
-        Private Sub AddNested(source As Object, handler As PropertyChangedEventHandler, visited As HashSet(Of Object))
+        ''' <summary>Detaches handler from source and from every object below it (the pair of AddNestedPropertyChangedHandlers).</summary>
+        <Extension()>
+        Public Sub RemoveNestedPropertyChangedHandlers(source As Object, handler As PropertyChangedEventHandler)
+            SetNested(source, handler, False, New HashSet(Of Object)(New SameObject()))
+        End Sub
+
+        Private Sub SetNested(source As Object, handler As PropertyChangedEventHandler, add As Boolean, visited As HashSet(Of Object))
             If source Is Nothing OrElse Not visited.Add(source) Then Return
             Dim npc = TryCast(source, INotifyPropertyChanged)
-            If npc IsNot Nothing Then AddHandler npc.PropertyChanged, handler
+            If npc IsNot Nothing Then
+                If add Then AddHandler npc.PropertyChanged, handler Else RemoveHandler npc.PropertyChanged, handler
+            End If
             For Each p In source.GetType().GetProperties(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public)
                 If Not p.CanRead OrElse p.GetIndexParameters().Length > 0 Then Continue For
                 If p.PropertyType.IsValueType OrElse p.PropertyType Is GetType(String) Then Continue For
@@ -60,7 +68,7 @@ Namespace Extensions
                 Catch ex As Reflection.TargetInvocationException
                     Continue For
                 End Try
-                If TypeOf child Is INotifyPropertyChanged Then AddNested(child, handler, visited)
+                If TypeOf child Is INotifyPropertyChanged Then SetNested(child, handler, add, visited)
             Next
         End Sub
 

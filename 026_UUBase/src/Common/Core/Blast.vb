@@ -236,17 +236,18 @@ Namespace Common.Core
             _inverseTransform = _transform.Inverse()
         End Sub
 
-        Public ReadOnly Property Transform As Matrix4
+        ''' <summary>The rows of the matrix into the blast's frame, as the mesh and point transforms take them.</summary>
+        Public ReadOnly Property Transform As Double(,)
             Get
                 If _transform Is Nothing Then computeTransform()
-                Return _transform
+                Return _transform.Rows
             End Get
         End Property
 
-        Public ReadOnly Property InverseTransform As Matrix4
+        Public ReadOnly Property InverseTransform As Double(,)
             Get
                 If _inverseTransform Is Nothing Then computeTransform()
-                Return _inverseTransform
+                Return _inverseTransform.Rows
             End Get
         End Property
 

@@ -94,6 +94,26 @@ Namespace Common.Core
 
     End Module
 
+    Public Module PrimingPointExtensions
+
+        ''' <summary>Whether any point's delay can be set: it lies in a charge and has a detonator to hold the delay.</summary>
+        <Extension>
+        Public Function ContainsPrimingPointsWhoseDelayCanBeChanged(points As IEnumerable(Of PrimingPoint)) As Boolean
+            Return points IsNot Nothing AndAlso points.Any(Function(p) DelayCanBeChanged(p))
+        End Function
+
+        ''' <summary>Whether any point's delay can be cleared: it can be changed and is set.</summary>
+        <Extension>
+        Public Function ContainsPrimingPointsWhoseDelayCanBeCleared(points As IEnumerable(Of PrimingPoint)) As Boolean
+            Return points IsNot Nothing AndAlso points.Any(Function(p) DelayCanBeChanged(p) AndAlso Not Double.IsNaN(p.Delay))
+        End Function
+
+        Private Function DelayCanBeChanged(p As PrimingPoint) As Boolean
+            Return p IsNot Nothing AndAlso p.Charge IsNot Nothing AndAlso p.Detonator IsNot Nothing
+        End Function
+
+    End Module
+
     Public Module RingExtensions
 
         <Extension>

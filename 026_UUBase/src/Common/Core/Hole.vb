@@ -141,16 +141,28 @@ Namespace Common.Core
             End Get
         End Property
 
-        Public ReadOnly Property Collar As Point3
+        ''' <summary>The first point of the line the hole follows; set, it moves that point alone.</summary>
+        Public Property Collar As Point3
             Get
                 Return ActiveLine.Collar
             End Get
+            Set(value As Point3)
+                Dim pts = ActiveLine.Polyline.Points
+                If pts.Count = 0 Then pts.Add(value.Clone()) Else pts(0) = value.Clone()
+                OnPropertyChanged(NameOf(Collar))
+            End Set
         End Property
 
-        Public ReadOnly Property Toe As Point3
+        ''' <summary>The last point of the line the hole follows; set, it moves that point alone.</summary>
+        Public Property Toe As Point3
             Get
                 Return ActiveLine.Toe
             End Get
+            Set(value As Point3)
+                Dim pts = ActiveLine.Polyline.Points
+                If pts.Count < 2 Then pts.Add(value.Clone()) Else pts(pts.Count - 1) = value.Clone()
+                OnPropertyChanged(NameOf(Toe))
+            End Set
         End Property
 
 

@@ -1,6 +1,7 @@
 Imports System.Collections.ObjectModel
 Imports System.Collections.Specialized
 Imports System.ComponentModel
+Imports UUBase.Common.DataStructures
 Imports UUBase.Common.Math.Geometry
 
 Namespace Common.Core
@@ -33,7 +34,7 @@ Namespace Common.Core
 
         Private _ring As Ring
         Private _index As Integer
-        Private WithEvents _decks As New ObservableCollection(Of SlotDeck)
+        Private WithEvents _decks As New ObservableCollectionWithElementPropertyChanged(Of SlotDeck)
         Private ReadOnly _holes As HoleCollection
 
         Public Sub New()
@@ -86,7 +87,7 @@ Namespace Common.Core
             End Get
         End Property
 
-        Public ReadOnly Property Decks As ObservableCollection(Of SlotDeck)
+        Public ReadOnly Property Decks As ObservableCollectionWithElementPropertyChanged(Of SlotDeck)
             Get
                 Return _decks
             End Get

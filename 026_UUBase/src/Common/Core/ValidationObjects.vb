@@ -182,4 +182,33 @@ Namespace Common.Core
 
     End Class
 
+    ''' <summary>
+    ''' A hole (or charge) diameter is valid when it is above zero and, for an explosive with a critical
+    ''' diameter, not below it: below it the explosive does not detonate steadily. The diameter and the
+    ''' critical diameter are in the same unit.
+    ''' </summary>
+    Public Class HoleDiameterValidationObject
+
+        Public Shared Function isValid(diameter As Double, explosive As Explosive) As Boolean
+            If Double.IsNaN(diameter) OrElse diameter <= 0 Then Return False
+            Return Not BelowCriticalDiameter(diameter, explosive)
+        End Function
+
+        ''' <summary>Why the diameter is refused, with the critical diameter as the caller writes it; empty when it is valid.</summary>
+        Public Shared Function getErrorMessage(diameter As Double, explosive As Explosive, criticalDiameterText As String) As String
+            If Double.IsNaN(diameter) OrElse diameter <= 0 Then Return "The hole diameter must be above zero."
+            If BelowCriticalDiameter(diameter, explosive) Then
+                Return String.Format("The hole diameter must not be below the critical diameter of the explosive ({0}).", criticalDiameterText)
+            End If
+            Return String.Empty
+        End Function
+
+        Private Shared Function BelowCriticalDiameter(diameter As Double, explosive As Explosive) As Boolean
+            If explosive Is Nothing Then Return False
+            Dim critical = explosive.CriticalDiameter
+            Return Not Double.IsNaN(critical) AndAlso critical > 0 AndAlso diameter < critical
+        End Function
+
+    End Class
+
 End Namespace

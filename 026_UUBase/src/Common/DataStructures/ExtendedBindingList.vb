@@ -34,6 +34,20 @@ Namespace Common.DataStructures
             Next
         End Sub
 
+        ''' <summary>Adds the items in their order, each with its own ItemAdded.</summary>
+        Public Sub AddRange(items As IEnumerable(Of T))
+            For Each element As T In items.ToList()
+                Add(element)
+            Next
+        End Sub
+
+        ''' <summary>Removes the first occurrence of each of the items, each with its own ItemRemoved.</summary>
+        Public Sub RemoveRange(items As IEnumerable(Of T))
+            For Each element As T In items.ToList()
+                Remove(element)
+            Next
+        End Sub
+
         Protected Overrides Sub InsertItem(index As Integer, item As T)
             MyBase.InsertItem(index, item)
             RaiseEvent ItemAdded(Me, New ItemEventArgs(item))

@@ -51,6 +51,30 @@ Namespace Common.DataStructures
             Next
         End Sub
 
+        ''' <summary>Removes every element that matches, each with its own CollectionChanged; returns how many went.</summary>
+        Public Function RemoveAll(match As Predicate(Of T)) As Integer
+            Dim removed = 0
+            For i = Count - 1 To 0 Step -1
+                If match(Me(i)) Then
+                    RemoveAt(i)
+                    removed += 1
+                End If
+            Next
+            Return removed
+        End Function
+
+        ''' <summary>Puts the elements in the comparer's order (equal ones keep theirs), moving each into its place.</summary>
+        Public Sub Sort(comparer As IComparer(Of T))
+            Dim sorted = Me.OrderBy(Function(x) x, comparer).ToList()
+            For i = 0 To sorted.Count - 1
+                Dim j = i
+                While Not Object.Equals(Me(j), sorted(i))
+                    j += 1
+                End While
+                If j <> i Then Move(j, i)
+            Next
+        End Sub
+
         Protected Overridable Sub OnElementPropertyChanged(e As ElementPropertyChangedEventArgs)
             RaiseEvent ElementPropertyChanged(Me, e)
         End Sub

@@ -212,6 +212,17 @@ Namespace Common.Math.Geometry
             Return New Polyline(SectionPoints(d1, d2))
         End Function
 
+        ''' <summary>
+        ''' The part of the chain between two distances from its first point, kept within its ends; it runs the
+        ''' chain's way whichever distance is given first.
+        ''' </summary>
+        Public Function CloneSection(fromDistance As Double, toDistance As Double) As Polyline
+            Dim total = length()
+            Dim a = System.Math.Max(0.0, System.Math.Min(total, System.Math.Min(fromDistance, toDistance)))
+            Dim b = System.Math.Max(0.0, System.Math.Min(total, System.Math.Max(fromDistance, toDistance)))
+            Return New Polyline(SectionPoints(a, b))
+        End Function
+
         Protected Function SectionPoints(d1 As Double, d2 As Double) As List(Of Point3)
             Dim lo = System.Math.Min(d1, d2)
             Dim hi = System.Math.Max(d1, d2)
