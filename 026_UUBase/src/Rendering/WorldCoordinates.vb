@@ -37,6 +37,19 @@ Namespace Rendering
 
     End Class
 
+    ''' <summary>Takes points of a plane's own frame back to the world.</summary>
+    Public NotInheritable Class LocalCoordinates
+
+        Private Sub New()
+        End Sub
+
+        ''' <summary>The world point of a point in the frame of the plane (the inverse of WorldCoordinates.To_LocalCoordinateSystem).</summary>
+        Public Shared Function To_World(plane As CoordinatePlane3, localPoint As Point3) As Point3
+            Return plane.origin + (localPoint.X * plane.uVector + localPoint.Y * plane.vVector + localPoint.Z * plane.normal)
+        End Function
+
+    End Class
+
     ''' <summary>Takes screen points of the 2-D views back to the world.</summary>
     Public NotInheritable Class ScreenCoordinates
 

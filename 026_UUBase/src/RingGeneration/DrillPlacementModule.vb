@@ -112,6 +112,7 @@ Namespace RingGeneration
 
             Dim origin = If(align_with_reference_point, level + (plane.project(reference_point) - level).dotProduct(right) * right, Point3.midpoint(first, last))
             Dim region As New PivotingRegion2({first, last}, New CoordinatePlane3(origin, right, n), drill.PivotPointHeight, PivotingRegion2.TypeOfPivotRegion.Auto)
+            region.MastOutline = drill.ConstructMastOutline()
             If drill.UseFixedPivots AndAlso drill.FixedPivots IsNot Nothing AndAlso drill.FixedPivots.Count > 0 Then
                 region.FixedPivots = drill.FixedPivots.Select(Function(p) p.Clone()).ToList()
             End If

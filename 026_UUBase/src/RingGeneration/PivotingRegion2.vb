@@ -26,11 +26,13 @@ Namespace RingGeneration
         ''' <summary>Half the height of the band drawn round the pivot line (m).</summary>
         Public Const BoundaryHalfWidth As Double = 0.1
 
-        Private Const StreamVersion As Integer = 1
+        Private Const StreamVersion As Integer = 2
         Private Const Tolerance As Double = 0.000001
 
         Private _controlPoints As List(Of Point3)
         Private _pivotPlane As CoordinatePlane3
+        Private _mastOutline As New List(Of PointF)
+        Private _boundaryPaths As New List(Of Polyline)
 
         Public Sub New(control_points As IEnumerable(Of Point3), pivot_plane As CoordinatePlane3, pivot_height As Double, region_type As TypeOfPivotRegion)
             _controlPoints = control_points.Select(Function(p) p.Clone()).ToList()
@@ -38,6 +40,32 @@ Namespace RingGeneration
             _pivotPlane = pivot_plane
             PivotHeight = pivot_height
             PivotRegionType = region_type
+        End Sub
+
+        ''' <summary>
+        ''' A manual region set up from the drill rig's own outline where no drift is found: the boundary stands
+        ''' for the drift (its lowest side the floor, its first side running across to the right), the pivot
+        ''' line is level at the rig's height across the rig's width about the boundary's middle, less the wall
+        ''' offsets, and the mast outline is the rig's. Throws a DrillingException when the offsets leave no room.
+        ''' </summary>
+        Public Sub New(boundary As Polyline, leftWallOffset As Double, rightWallOffset As Double, mastOutline As List(Of PointF), width As Double, height As Double)
+            Dim pts = boundary.Points
+            If pts.Count < 2 Then Throw New DrillingException("The drill rig's outline has no extent.")
+            Dim right = New Vector3(pts(1).X - pts(0).X, pts(1).Y - pts(0).Y, 0).norm()
+            Dim up = Vector3.Up
+            Dim floor = pts.Min(Function(p) p.Z)
+            Dim box = pts.boundingBox()
+            Dim centre = Point3.midpoint(box.Item1, box.Item2)
+            Dim level = New Point3(centre.X, centre.Y, floor + height)
+            Dim first = level + (leftWallOffset - width / 2) * right
+            Dim last = level + (width / 2 - rightWallOffset) * right
+            If (last - first).dotProduct(right) < -Tolerance Then Throw New DrillingException("The drill's wall offsets leave no room for it in the drill rig's outline.")
+            _controlPoints = New List(Of Point3) From {first, last}
+            _pivotPlane = New CoordinatePlane3(Point3.midpoint(first, last), right, up.crossProduct(right).norm())
+            PivotHeight = height
+            PivotRegionType = TypeOfPivotRegion.Manual
+            _boundaryPaths.Add(boundary.Clone())
+            If mastOutline IsNot Nothing Then _mastOutline = mastOutline.ToList()
         End Sub
 
         Public Sub New(inputStream As Stream)
@@ -61,6 +89,17 @@ Namespace RingGeneration
                     FixedPivots.Add(New Pivot(New Point2(r.ReadDouble(), r.ReadDouble()), r.ReadInt32()))
                 Next
             End If
+            If version < 2 Then Return
+            For i = 1 To r.ReadInt32()
+                _mastOutline.Add(New PointF(r.ReadSingle(), r.ReadSingle()))
+            Next
+            For i = 1 To r.ReadInt32()
+                Dim path As New Polyline()
+                For j = 1 To r.ReadInt32()
+                    path.Points.Add(ReadPoint(r))
+                Next
+                _boundaryPaths.Add(path)
+            Next
         End Sub
 
         Public Sub WriteToStream(outputStream As Stream, saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
@@ -81,6 +120,17 @@ Namespace RingGeneration
                     w.Write(p.LocalPoint.X) : w.Write(p.LocalPoint.Y) : w.Write(p.MaximumHoleCount)
                 Next
             End If
+            w.Write(_mastOutline.Count)
+            For Each p In _mastOutline
+                w.Write(p.X) : w.Write(p.Y)
+            Next
+            w.Write(_boundaryPaths.Count)
+            For Each path In _boundaryPaths
+                w.Write(path.Points.Count)
+                For Each p In path.Points
+                    WritePoint(w, p)
+                Next
+            Next
             w.Flush()
         End Sub
 
@@ -123,6 +173,33 @@ Namespace RingGeneration
                 Return FixedPivots IsNot Nothing AndAlso FixedPivots.Count > 0
             End Get
         End Property
+
+        ''' <summary>The outline of the drill's mast in its own frame: x across it, y along it from the pivot (m).</summary>
+        Friend Property MastOutline As List(Of PointF)
+            Get
+                Return _mastOutline
+            End Get
+            Set(value As List(Of PointF))
+                _mastOutline = If(value, New List(Of PointF))
+            End Set
+        End Property
+
+        ''' <summary>The outlines the region was set up in when they were not the drift's (the drill rig's own); empty otherwise.</summary>
+        Public Function PivotBoundaryPath() As List(Of Polyline)
+            Return _boundaryPaths.Select(Function(p) p.Clone()).ToList()
+        End Function
+
+        ''' <summary>
+        ''' The mast's outline in the ring's view, its length along the direction and its pivot at the given
+        ''' point (the view's x along the pivot line, y up); empty without a mast outline.
+        ''' </summary>
+        Public Function GetMastOutline(direction As Vector3, pivot As PointF) As List(Of PointF)
+            Dim ax = direction.dotProduct(_pivotPlane.uVector)
+            Dim ay = direction.dotProduct(_pivotPlane.normal)
+            Dim len = System.Math.Sqrt(ax * ax + ay * ay)
+            If len < Tolerance Then ax = 0 : ay = 1 Else ax /= len : ay /= len
+            Return _mastOutline.Select(Function(p) New PointF(CSng(pivot.X + p.X * ay + p.Y * ax), CSng(pivot.Y - p.X * ax + p.Y * ay))).ToList()
+        End Function
 
         ''' <summary>The fixed pivots in the world, in the order of FixedPivots.</summary>
         Public Function FixedPivotPoints() As List(Of Point3)
@@ -210,6 +287,8 @@ Namespace RingGeneration
         Public Function Translate(offset As Vector3) As PivotingRegion2
             Dim moved As New PivotingRegion2(_controlPoints.Select(Function(p) p + offset), New CoordinatePlane3(_pivotPlane.origin + offset, _pivotPlane.uVector, _pivotPlane.vVector), PivotHeight, TypeOfPivotRegion.Manual)
             moved.FixedPivots = CopyFixedPivots()
+            moved._mastOutline = _mastOutline.ToList()
+            moved._boundaryPaths = _boundaryPaths.Select(Function(b) New Polyline(b.Points.Select(Function(p) p + offset))).ToList()
             Return moved
         End Function
 
@@ -218,12 +297,16 @@ Namespace RingGeneration
             Dim points = _controlPoints.Select(Function(p, i) If(i = index, p + offset, p.Clone())).ToList()
             Dim moved As New PivotingRegion2(points, _pivotPlane, PivotHeight, TypeOfPivotRegion.Manual)
             moved.FixedPivots = CopyFixedPivots()
+            moved._mastOutline = _mastOutline.ToList()
+            moved._boundaryPaths = _boundaryPaths.Select(Function(b) b.Clone()).ToList()
             Return moved
         End Function
 
         Public Function Clone() As PivotingRegion2
             Dim copy As New PivotingRegion2(_controlPoints, _pivotPlane, PivotHeight, PivotRegionType)
             copy.FixedPivots = CopyFixedPivots()
+            copy._mastOutline = _mastOutline.ToList()
+            copy._boundaryPaths = _boundaryPaths.Select(Function(b) b.Clone()).ToList()
             Return copy
         End Function
 

@@ -282,6 +282,31 @@ Namespace Common.Core
             Return CInt(System.Math.Ceiling(holeLength / _rodLength - 0.000000001))
         End Function
 
+        ''' <summary>
+        ''' The rig's outline across the drift where it stands: Width wide, centred on the point (its floor) and
+        ''' Height tall, at right angles to the azimuth; from the bottom left corner (looking along the azimuth)
+        ''' to the right and round, closed.
+        ''' </summary>
+        Public Function RetrieveDrillRigBoundary(referencePoint As Point3, azimuth As Double) As Polyline
+            Dim right = Vector3.CreateNormalVector(azimuth, 0).crossProduct(Vector3.Up).norm()
+            Dim half = (Width / 2) * right
+            Dim up = Height * Vector3.Up
+            Dim bottomLeft = referencePoint - half
+            Dim bottomRight = referencePoint + half
+            Return New Polyline({bottomLeft, bottomRight, bottomRight + up, bottomLeft + up, bottomLeft})
+        End Function
+
+        ''' <summary>
+        ''' The mast's outline in its own frame (m): x across it, MastWidth wide about its axis, y along it from
+        ''' the boom's pivot, which lies MastPivotOffset from the mast's back end; MastLength long.
+        ''' </summary>
+        Public Function ConstructMastOutline() As List(Of PointF)
+            Dim half = CSng(MastWidth / 2)
+            Dim back = CSng(-MastPivotOffset)
+            Dim front = CSng(MastLength - MastPivotOffset)
+            Return New List(Of PointF) From {New PointF(-half, back), New PointF(half, back), New PointF(half, front), New PointF(-half, front)}
+        End Function
+
         Public Property LeftRotationAngleLimit As Double
             Get
                 Return _leftRotationAngleLimit

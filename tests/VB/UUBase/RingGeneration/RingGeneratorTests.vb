@@ -65,6 +65,26 @@ Namespace UUBase.RingGenerationTests
             Assert.Throws(Of DrillingException)(Function() placement.SetupDrill(RingPlane, 3, 3, New Point3(0, 0, 0), 0, False))
         End Sub
 
+        <Fact>
+        Public Sub WithoutDriftTheRegionIsSetInTheRigsOutlineAndKeepsItsMast()
+            ' As the hole layout's manual drill region falls back on the rig's outline when no drift is found.
+            Dim drill As New DrillRig() With {.Width = 3, .Height = 2, .MastWidth = 0.4, .MastLength = 6, .MastPivotOffset = 1}
+            Dim boundary = drill.RetrieveDrillRigBoundary(New Point3(0, 60, 0), 0)
+            Dim region As New PivotingRegion2(boundary, 0.5, 0.5, drill.ConstructMastOutline(), drill.Width, drill.Height)
+            Assert.Equal({New Point3(-1, 60, 2), New Point3(1, 60, 2)}, region.ControlPoints)
+            Assert.Equal(boundary.Points, Assert.Single(region.PivotBoundaryPath()).Points)
+
+            Dim stream As New IO.MemoryStream()
+            region.WriteToStream(stream, Nothing)
+            stream.Position = 0
+            ' A hole straight up from a pivot drawn at (1, 1): the mast runs 1 m below it to 5 m above it.
+            Dim mast = New PivotingRegion2(stream).GetMastOutline(Vector3.Up, New PointF(1, 1))
+            Assert.Equal(0.8F, mast.Min(Function(p) p.X), 4)
+            Assert.Equal(1.2F, mast.Max(Function(p) p.X), 4)
+            Assert.Equal(0.0F, mast.Min(Function(p) p.Y), 4)
+            Assert.Equal(6.0F, mast.Max(Function(p) p.Y), 4)
+        End Sub
+
     End Class
 
 End Namespace

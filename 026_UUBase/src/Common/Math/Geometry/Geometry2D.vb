@@ -500,6 +500,14 @@ Namespace Common.Math.Geometry
             Return inside
         End Function
 
+        ''' <summary>Whether p lies inside the outline; a point on the outline (within a ten-thousandth) is inside only when the boundary is included.</summary>
+        Public Function Contains(p As PointF, includeBoundary As Boolean) As Boolean
+            If Segments.Any(Function(s) s.DistanceTo(p) <= BoundaryTolerance) Then Return includeBoundary
+            Return Contains(p)
+        End Function
+
+        Friend Const BoundaryTolerance As Single = 0.0001F
+
         ''' <summary>The points where the segment crosses the outline, in the order of the outline.</summary>
         Public Function Intersect(segment As LineSegmentF) As IEnumerable(Of PointF)
             Dim result As New List(Of PointF)
@@ -564,6 +572,11 @@ Namespace Common.Math.Geometry
             Return OutsidePolygon.Contains(p) AndAlso Not PolygonHoles.Any(Function(h) h.Contains(p))
         End Function
 
+        ''' <summary>Whether p lies inside the outline and in none of the holes; the edges of both count as inside only when the boundary is included.</summary>
+        Public Function Contains(p As PointF, includeBoundary As Boolean) As Boolean
+            Return OutsidePolygon.Contains(p, includeBoundary) AndAlso Not PolygonHoles.Any(Function(h) h.Contains(p, Not includeBoundary))
+        End Function
+
         Public Function Area() As Double
             Return OutsidePolygon.Area() - PolygonHoles.Sum(Function(h) h.Area())
         End Function
@@ -578,6 +591,31 @@ Namespace Common.Math.Geometry
         End Function
 
     End Class
+
+    Public Module ComplexPolygonFExtensions
+
+        ''' <summary>
+        ''' The regions within the distance of the polygon (outside it for a positive distance, its edges moved
+        ''' inwards for a negative one), with round corners; the holes shrink or grow the other way.
+        ''' </summary>
+        <Runtime.CompilerServices.Extension()>
+        Public Function Offset(polygon As ComplexPolygonF, distance As Double) As List(Of ComplexPolygonF)
+            Dim paths As New Clipper2Lib.PathsD From {ToPath(polygon.OutsidePolygon, True)}
+            For Each h In polygon.PolygonHoles
+                paths.Add(ToPath(h, False))
+            Next
+            Dim result = Clipper2Lib.Clipper.InflatePaths(paths, distance, Clipper2Lib.JoinType.Round, Clipper2Lib.EndType.Polygon, 2.0, 6)
+            Return PolygonF.Nest(result)
+        End Function
+
+        ''' <summary>The outline as a path turning the way asked (counter-clockwise for an outline, clockwise for a hole).</summary>
+        Private Function ToPath(polygon As PolygonF, counterClockwise As Boolean) As Clipper2Lib.PathD
+            Dim pts = polygon.Points.Select(Function(p) New Clipper2Lib.PointD(p.X, p.Y)).ToList()
+            If (polygon.SignedArea() > 0) <> counterClockwise Then pts.Reverse()
+            Return New Clipper2Lib.PathD(pts)
+        End Function
+
+    End Module
 
     ''' <summary>An open path of the screen or a drawing, drawn and hit-tested as a figure.</summary>
     <Serializable>

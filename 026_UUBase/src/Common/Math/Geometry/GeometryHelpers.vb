@@ -103,6 +103,18 @@ Namespace Common.Math.Geometry
 
     End Module
 
+    ''' <summary>Vector3 helpers.</summary>
+    Public Module Vector3Extensions
+
+        ''' <summary>Whether the two vectors lie within tolerance of each other in each component.</summary>
+        <Extension()>
+        Public Function EffectivelyEqualValue(a As Vector3, b As Vector3, tolerance As Double) As Boolean
+            If a Is Nothing OrElse b Is Nothing Then Return a Is b
+            Return System.Math.Abs(a.X - b.X) <= tolerance AndAlso System.Math.Abs(a.Y - b.Y) <= tolerance AndAlso System.Math.Abs(a.Z - b.Z) <= tolerance
+        End Function
+
+    End Module
+
     ''' <summary>Plane3 helpers: frames on a plane and the sections of solids through it.</summary>
     Public Module Plane3Extensions
 

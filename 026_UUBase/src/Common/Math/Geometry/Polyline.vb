@@ -343,4 +343,30 @@ Namespace Common.Math.Geometry
 
     End Class
 
+    ''' <summary>Paths made from other paths.</summary>
+    Public NotInheritable Class PolylineFactory
+
+        Private Sub New()
+        End Sub
+
+        ''' <summary>
+        ''' The part of a loop (its last point joined to its first) from one distance along it to another, always
+        ''' running forwards: past the loop's start when the second distance is the smaller.
+        ''' </summary>
+        Public Shared Function CreateLoopSection(path As Polyline, fromDistance As Double, toDistance As Double) As Polyline
+            Dim pts = path.Points.ToList()
+            If pts.Count > 1 AndAlso Not pts(0) = pts(pts.Count - 1) Then pts.Add(pts(0))
+            Dim closed As New Polyline(pts)
+            Dim total = closed.length()
+            If total = 0 Then Return New Polyline(pts)
+            Dim a = fromDistance - System.Math.Floor(fromDistance / total) * total
+            Dim b = toDistance - System.Math.Floor(toDistance / total) * total
+            If a <= b Then Return closed.CloneSection(a, b)
+            Dim result = closed.CloneSection(a, total).Points
+            result.AddRange(closed.CloneSection(0.0, b).Points.Skip(1))
+            Return New Polyline(result)
+        End Function
+
+    End Class
+
 End Namespace
