@@ -286,7 +286,7 @@ Namespace Common.Core
             Next
         End Sub
 
-        Private Function ReadSlot(reader As BinaryReader, products As ProductTable, version As Integer) As Slot
+        Friend Function ReadSlot(reader As BinaryReader, products As ProductTable, version As Integer) As Slot
             Dim s As New Slot() With {.Id = reader.ReadString(), .Index = reader.ReadInt32(), .ErrorData = reader.ReadString()}
             If reader.ReadBoolean() Then
                 Dim o = ReadPoint(reader), u = ReadVector(reader)
@@ -321,5 +321,24 @@ Namespace Common.Core
         End Function
 
     End Module
+
+    ''' <summary>
+    ''' A ring's slot stored on its own, as ring-set files of format 21 and before hold it after their ring:
+    ''' the ring format's version, the table of the products its holes use, then the slot as a ring holds it.
+    ''' The slot comes without its ring.
+    ''' </summary>
+    Public NotInheritable Class SlotSerialization
+
+        Private Sub New()
+        End Sub
+
+        Public Shared Function Read(inputStream As Stream) As Slot
+            Dim reader As New BinaryReader(inputStream)
+            Dim version = reader.ReadInt32()
+            If version < 1 OrElse version > RingSerialization.StreamVersion Then Throw New InvalidDataException(String.Format("Slot version {0} cannot be read.", version))
+            Return RingSerialization.ReadSlot(reader, RingSerialization.ProductTable.Read(reader), version)
+        End Function
+
+    End Class
 
 End Namespace

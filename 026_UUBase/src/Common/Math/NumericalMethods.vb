@@ -11,6 +11,20 @@ Namespace Common.Math.NumericalMethods
 
         Public Delegate Function FittableFunction(x As Double, parameters As Double()) As Double
 
+        ''' <summary>The partial derivatives of a fittable function by each of its parameters at x.</summary>
+        Public Delegate Function PartialDerivatives(x As Double, parameters As Double()) As Double()
+
+        ''' <summary>a·exp(b·x) + c, the parameters being a, b and c (the expansion factor against the vertical column length).</summary>
+        Public Shared Function ExponentialFunc(x As Double, parameters As Double()) As Double
+            Return parameters(0) * System.Math.Exp(parameters(1) * x) + parameters(2)
+        End Function
+
+        ''' <summary>The partial derivatives of ExponentialFunc by a, b and c.</summary>
+        Public Shared Function ExponentialPartialDerivativeFunc(x As Double, parameters As Double()) As Double()
+            Dim e = System.Math.Exp(parameters(1) * x)
+            Return {e, parameters(0) * x * e, 1.0}
+        End Function
+
         ''' <summary>
         ''' The VOD (m/s) of a charge of diameter x (m) on the explosive's curve. The parameters are m, n, c,
         ''' Vi slope, Vi intercept, velocity parameter, critical diameter (m) and loaded density (g/cc), in that order.
@@ -24,8 +38,9 @@ Namespace Common.Math.NumericalMethods
 
     ''' <summary>
     ''' A least-squares fit of a function's parameters to points (X the argument, Y the value): the parameters
-    ''' that are not fixed are varied from their initial values (downhill simplex) until the mean square error
-    ''' of the points stops falling.
+    ''' that are not fixed are varied from their initial values until the mean square error of the points stops
+    ''' falling: by damped Gauss-Newton steps (Levenberg-Marquardt) where the partial derivatives are given,
+    ''' else by the downhill simplex.
     ''' </summary>
     Public Class BestFit
 
@@ -33,12 +48,24 @@ Namespace Common.Math.NumericalMethods
         Private ReadOnly _points As Point2()
         Private _parameters As Double()
         Private _fixed As New HashSet(Of Integer)
+        Private ReadOnly _derivatives As FittableFunctions.PartialDerivatives
 
         Public Sub New(func As FittableFunctions.FittableFunction, points As Point2(), initialParameters As Double())
             _function = func
             _points = If(points, New Point2() {})
             _parameters = CType(initialParameters.Clone(), Double())
         End Sub
+
+        Public Sub New(func As FittableFunctions.FittableFunction, points As Point2(), initialParameters As Double(), derivatives As FittableFunctions.PartialDerivatives)
+            Me.New(func, points, initialParameters)
+            _derivatives = derivatives
+        End Sub
+
+        ''' <summary>The mean of the points' errors as a percentage of their values (points of value 0 left out).</summary>
+        Public Function ComputeMeanPercentError() As Double
+            Dim errors = _points.Where(Function(p) p.Y <> 0).Select(Function(p) System.Math.Abs((_function(p.X, _parameters) - p.Y) / p.Y) * 100).ToList()
+            Return If(errors.Count = 0, 0, errors.Average())
+        End Function
 
         ''' <summary>The parameters at these indices keep their values in the fit.</summary>
         Public Sub FixParameters(indices As Integer())
@@ -61,6 +88,82 @@ Namespace Common.Math.NumericalMethods
             Return sum / _points.Length
         End Function
 
+        ''' <summary>Levenberg-Marquardt steps on the free parameters from their current values.</summary>
+        Private Function DampedLeastSquares(free As Integer(), cost As Func(Of Double(), Double), full As Func(Of Double(), Double())) As Double()
+            Dim n = free.Length
+            Dim v = free.Select(Function(i) _parameters(i)).ToArray()
+            Dim current = cost(v)
+            Dim lambda = 0.001
+            For iteration = 1 To 1000
+                ' The normal equations (JᵀJ + λ·diag(JᵀJ))·δ = Jᵀr of the residuals r = y − f.
+                Dim jtj(n - 1, n - 1) As Double
+                Dim jtr(n - 1) As Double
+                Dim all = full(v)
+                For Each p In _points
+                    Dim r = p.Y - _function(p.X, all)
+                    Dim d = _derivatives(p.X, all)
+                    For a = 0 To n - 1
+                        jtr(a) += d(free(a)) * r
+                        For b = 0 To n - 1
+                            jtj(a, b) += d(free(a)) * d(free(b))
+                        Next
+                    Next
+                Next
+                Dim improved = False
+                While lambda < 10000000000.0
+                    Dim m(n - 1, n - 1) As Double
+                    For a = 0 To n - 1
+                        For b = 0 To n - 1
+                            m(a, b) = jtj(a, b)
+                        Next
+                        m(a, a) += lambda * If(jtj(a, a) > 0, jtj(a, a), 1)
+                    Next
+                    Dim delta = Solve(m, CType(jtr.Clone(), Double()))
+                    If delta IsNot Nothing Then
+                        Dim trial = v.Select(Function(x, k) x + delta(k)).ToArray()
+                        Dim trialCost = cost(trial)
+                        If trialCost < current Then
+                            improved = Double.IsInfinity(current) OrElse current - trialCost > 0.000000000001 * current
+                            v = trial : current = trialCost : lambda /= 10
+                            Exit While
+                        End If
+                    End If
+                    lambda *= 10
+                End While
+                If Not improved Then Exit For
+            Next
+            Return v
+        End Function
+
+        ''' <summary>The solution of m·x = b (Gaussian elimination with partial pivoting); Nothing when m is singular.</summary>
+        Private Shared Function Solve(m As Double(,), b As Double()) As Double()
+            Dim n = b.Length
+            For c = 0 To n - 1
+                Dim pivot = Enumerable.Range(c, n - c).OrderByDescending(Function(r) System.Math.Abs(m(r, c))).First()
+                If System.Math.Abs(m(pivot, c)) < 1.0E-300 Then Return Nothing
+                For k = 0 To n - 1
+                    Dim t = m(c, k) : m(c, k) = m(pivot, k) : m(pivot, k) = t
+                Next
+                Dim tb = b(c) : b(c) = b(pivot) : b(pivot) = tb
+                For r = c + 1 To n - 1
+                    Dim f = m(r, c) / m(c, c)
+                    For k = c To n - 1
+                        m(r, k) -= f * m(c, k)
+                    Next
+                    b(r) -= f * b(c)
+                Next
+            Next
+            Dim x(n - 1) As Double
+            For r = n - 1 To 0 Step -1
+                Dim sum = b(r)
+                For k = r + 1 To n - 1
+                    sum -= m(r, k) * x(k)
+                Next
+                x(r) = sum / m(r, r)
+            Next
+            Return x
+        End Function
+
         ''' <summary>Fits the free parameters and returns all of them (the fixed ones as they were); they become the current ones.</summary>
         Public Function Fit() As List(Of Double)
             Dim free = Enumerable.Range(0, _parameters.Length).Where(Function(i) Not _fixed.Contains(i)).ToArray()
@@ -74,6 +177,10 @@ Namespace Common.Math.NumericalMethods
                            Return all
                        End Function
             Dim cost = Function(v As Double()) MeanSquareError(full(v))
+            If _derivatives IsNot Nothing Then
+                _parameters = full(DampedLeastSquares(free, cost, full))
+                Return _parameters.ToList()
+            End If
 
             ' The starting simplex: the initial values and, for each, one vertex with that value moved by 5 %.
             Dim simplex As New List(Of Double())

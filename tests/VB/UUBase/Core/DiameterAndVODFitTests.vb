@@ -41,6 +41,16 @@ Namespace UUBase.CoreEntities
         End Sub
 
         <Fact>
+        Public Sub ExpansionCurveIsFittedFromTheBuildersStartingGuess()
+            ' As the expansion expression builder fits a·exp(b·x) + c to its points, starting from 1, 1, 1.
+            Dim points = Enumerable.Range(1, 10).Select(Function(i) New Point2(i, 0.2 * System.Math.Exp(0.15 * i) + 1.1)).ToArray()
+            Dim fit As New BestFit(AddressOf FittableFunctions.ExponentialFunc, points, {1.0, 1.0, 1.0}, AddressOf FittableFunctions.ExponentialPartialDerivativeFunc)
+            Dim result = fit.Fit()
+            Assert.True(fit.ComputeMeanPercentError() < 0.01)
+            Assert.Equal(0.15, result(1), 3)
+        End Sub
+
+        <Fact>
         Public Sub RedrilledCollarMovesAloneAndAChargeSectionRunsTheHolesWay()
             Dim hole = HoleFactory.NewStraightHole("H1", New Point3(0, 0, 0), New Point3(0, 0, 10), 0.05, False)
             hole.Collar = New Point3(0, 0, 2)
