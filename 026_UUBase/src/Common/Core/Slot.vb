@@ -302,6 +302,13 @@ Namespace Common.Core
         Public Property Slot As Slot
         Public ReadOnly Property Charges As DeckChargeCollection
 
+        ''' <summary>The code of the kind of charge the deck holds (its first charge's ChargeTypeID; 0 for an empty deck).</summary>
+        Public ReadOnly Property ChargeTypeCode As Integer
+            Get
+                Return If(Charges.Count = 0, 0, Charges(0).ChargeTypeID)
+            End Get
+        End Property
+
         ''' <summary>Puts every charge of the deck in the blast (-1: in none).</summary>
         Public Sub SetAllBlastIDs(blastId As Integer)
             For Each c In Charges

@@ -118,6 +118,8 @@ Namespace Common.Core
             IDH_TOPIC_Z_AXIS_1 = 109
             IDH_TOPIC_CREATE_A_NEW_BLAST_WINDOW = 110
             IDH_TOPIC_IMPORT_POLYLINES_WINDOW = 111
+            ''' <summary>The link of a warning that lists the meshes that are not closed (not a help topic of its own).</summary>
+            IDH_TOPIC_INVALID_MESH = 112
         End Enum
 
     End Module
