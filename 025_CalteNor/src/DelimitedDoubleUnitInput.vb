@@ -312,6 +312,18 @@ Public Class DelimitedDoubleUnitInput
     End Property
     Public Const PI_DISPLEYED_DIGITS As String = "DisplayDigits"
 
+    ' DisplayedDigits under the name of its change notice.
+    <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)>
+    <ComponentModel.Browsable(False)>
+    Public Property DisplayDigits As Integer
+        Get
+            Return DisplayedDigits
+        End Get
+        Set(ByVal value As Integer)
+            DisplayedDigits = value
+        End Set
+    End Property
+
     Private p_trailing_zeros As Boolean
     Public Property DisplayTrailingZeros As Boolean Implements IDisplayDecimalsWithUnits.DisplayTrailingZeros
         Get
@@ -326,6 +338,18 @@ Public Class DelimitedDoubleUnitInput
         End Set
     End Property
     Public Const PI_SHOW_TRAILING_ZEROS As String = "ShowTrailingZeros"
+
+    ' DisplayTrailingZeros under the name of its change notice.
+    <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)>
+    <ComponentModel.Browsable(False)>
+    Public Property ShowTrailingZeros As Boolean
+        Get
+            Return DisplayTrailingZeros
+        End Get
+        Set(ByVal value As Boolean)
+            DisplayTrailingZeros = value
+        End Set
+    End Property
 
     Private p_delimiter As Char
     <ComponentModel.DefaultValue(";"c)>
@@ -375,6 +399,7 @@ Public Class DelimitedDoubleUnitInput
     Public Enum EmptyStateValue
         EmptyList
         PreviousValue
+        NoLongerNull = PreviousValue
     End Enum
     Private p_when_user_types_empty_value As EmptyStateValue
     <ComponentModel.DefaultValue(EmptyStateValue.PreviousValue)>

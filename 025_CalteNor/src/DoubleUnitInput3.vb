@@ -89,7 +89,31 @@ Partial Public Class DoubleUnitInput3
             ' value.
             UpdateEndorsement()
             OnPropertyChanged(PI_BASE_VALUE)
+            OnPropertyChanged(PI_VALUE)
+            RaiseEvent BaseValueChanged(Me, EventArgs.Empty)
+            RaiseEvent ValueChanged(Me, EventArgs.Empty)
 
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Raised with PropertyChanged when the base value changes: a binding that listens for a
+    ''' property's own change event (Mono's) writes the value back through them.
+    ''' </summary>
+    Public Event BaseValueChanged As EventHandler
+    Public Event ValueChanged As EventHandler
+
+    Public Const PI_VALUE As String = "Value"
+    ''' <summary>
+    ''' The base value under the name the views bind to.
+    ''' </summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
+    Public Property Value() As Double
+        Get
+            Return BaseValue
+        End Get
+        Set(ByVal value As Double)
+            BaseValue = value
         End Set
     End Property
 
@@ -182,12 +206,24 @@ Partial Public Class DoubleUnitInput3
 
 #Region "DisplayState"
     ''' <summary>
-    ''' What an emptied textbox commits on validating: NaN, 0, or the current display value.
+    ''' What an emptied textbox commits on validating: NaN, 0, the current display value, or
+    ''' negative infinity. The designers also write these states under the other names below.
     ''' </summary>
     Public Enum EmptyStateValue
         [NaN]
         Zero
         PreviousValue
+        NegativeInfinity
+        LeaveEmpty = [NaN]
+        DisplayAsEmptyOnly = [NaN]
+        Transparent = [NaN]
+        SetToZero = Zero
+        AskUserTheState = Zero
+        ReturnPreviousValid = PreviousValue
+        Cancel = PreviousValue
+        avoid_empty_state = PreviousValue
+        StoredValueThenCalculatedValue = PreviousValue
+        SetToFirstAppropriateUnit = PreviousValue
     End Enum
     Public Const PI_INPUT_BOX_STATE As String = "InputBoxState"
     Private _inputBoxState As IDisplayErrorHighlight.State
@@ -692,6 +728,19 @@ Partial Public Class DoubleUnitInput3
         End Set
     End Property
 
+    ''' <summary>
+    ''' DisplayUnitSelector under the name of its change notice.
+    ''' </summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
+    Public Property UnitSelectionEnabled() As Boolean
+        Get
+            Return DisplayUnitSelector
+        End Get
+        Set(ByVal value As Boolean)
+            DisplayUnitSelector = value
+        End Set
+    End Property
+
 #End Region
 
 
@@ -763,6 +812,19 @@ Partial Public Class DoubleUnitInput3
         End Set
     End Property
 
+    ''' <summary>
+    ''' DisplayedDigits under the name the designers set.
+    ''' </summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
+    Public Property NumberOfSignificantDigits() As Integer
+        Get
+            Return DisplayedDigits
+        End Get
+        Set(ByVal value As Integer)
+            DisplayedDigits = value
+        End Set
+    End Property
+
     Public Const PI_SHOW_TRAILING_ZEROS As String = "ShowTrailingZeros"
     Dim _showTrailingZeros As Boolean = True
     ''' <summary>
@@ -781,6 +843,19 @@ Partial Public Class DoubleUnitInput3
             _showTrailingZeros = value
             SetDisplayFormat()
             OnPropertyChanged(PI_SHOW_TRAILING_ZEROS)
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' DisplayTrailingZeros under the name of its change notice.
+    ''' </summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
+    Public Property ShowTrailingZeros() As Boolean
+        Get
+            Return DisplayTrailingZeros
+        End Get
+        Set(ByVal value As Boolean)
+            DisplayTrailingZeros = value
         End Set
     End Property
 
@@ -833,13 +908,15 @@ Partial Public Class DoubleUnitInput3
         End If
 
         ' This fallback is used only when the textbox is empty. WhenUserEntersEmptyValue chooses
-        ' it: NaN, the current display value, or 0.
+        ' it: NaN, the current display value, negative infinity, or 0.
         Dim enteredValue As Double
         Select Case WhenUserEntersEmptyValue
             Case EmptyStateValue.NaN
                 enteredValue = Double.NaN
             Case EmptyStateValue.PreviousValue
                 enteredValue = _displayValue
+            Case EmptyStateValue.NegativeInfinity
+                enteredValue = Double.NegativeInfinity
             Case Else
                 enteredValue = 0.0
         End Select

@@ -8,7 +8,7 @@ Imports UUBase.Common.Math.Units
 ''' </summary>
 Public MustInherit Class GridColumnDecimalWithUnits
     Inherits GridColumnDecimals
-    Implements IDisplayDecimalsWithUnits, IDefineSeparateDefaultUnits
+    Implements IDisplayDecimalsWithUnits, IDefineSeparateDefaultUnits, IDefineUserSpecifiedUnit
 
     Private _unitConverter As UnitConverter
 
@@ -45,6 +45,23 @@ Public MustInherit Class GridColumnDecimalWithUnits
             _unitConverter.TargetIndex = value
             RefreshEditors()
             OnPropertyChanged("DisplayUnit")
+        End Set
+    End Property
+
+    Private _columnSpecificUnit As Integer
+    ''' <summary>
+    ''' The unit the user picked for this column, shown while the grid's units are ColumnSpecific.
+    ''' </summary>
+    Public Property ColumnSpecificUnit As Integer Implements IDefineUserSpecifiedUnit.UserSpecifiedUnit
+        Get
+            Return _columnSpecificUnit
+        End Get
+        Set(ByVal value As Integer)
+            If value = _columnSpecificUnit Then Exit Property
+            _columnSpecificUnit = value
+            Dim grid As AwesomeSupergrid = TryCast(SuperGrid, AwesomeSupergrid)
+            If grid IsNot Nothing AndAlso grid.Units = AwesomeGridEnumerations.GridUnits.ColumnSpecific Then DisplayUnit = value
+            OnPropertyChanged("ColumnSpecificUnit")
         End Set
     End Property
 

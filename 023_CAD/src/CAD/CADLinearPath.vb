@@ -29,6 +29,16 @@ Public Class CADLinearPath
         _intensity = Intensity.Normal
     End Sub
 
+    ''' <summary>
+    ''' Reads a path written by writeToStream: the path's points, then its colour as A, R, G, B.
+    ''' </summary>
+    Public Sub New(ByVal inputStream As Stream)
+        MyBase.New(inputStream)
+        Dim reader = New BinaryReader(inputStream)
+        _color = Drawing.Color.FromArgb(reader.ReadByte(), reader.ReadByte(), reader.ReadByte(), reader.ReadByte())
+        _intensity = Intensity.Normal
+    End Sub
+
     Protected _intensity As Intensity
     Public Property brightness As Intensity
         Get

@@ -56,6 +56,14 @@ namespace DevComponents.AdvTree
         public bool DoubleClickTogglesNode { get; set; } = true;
         public bool DragDropEnabled { get; set; } = true;
         public bool GridColumnLines { get; set; } = true;
+        /// <summary>The colour of the column lines drawn between the columns' cells (empty: the system's light control colour).</summary>
+        public Color GridLinesColor { get; set; }
+        /// <summary>The back colour of every second row (empty: none).</summary>
+        public Color AlternateRowColor { get; set; }
+        public bool GridColumnLineResizeEnabled { get; set; }
+        public bool AllowExternalDrop { get; set; } = true;
+        public bool KeyboardSearchEnabled { get; set; } = true;
+        public int DropAsChildOffset { get; set; }
         public bool HotTracking { get; set; }
         public bool CellEdit { get; set; }
         public bool ExpandButtonVisible { get; set; } = true;
@@ -504,6 +512,8 @@ namespace DevComponents.AdvTree
                     : node.IsMouseOver && node.StyleMouseOver != null ? node.StyleMouseOver
                     : node.Style ?? NodeStyle;
                 var full = new Rectangle(0, node.Bounds.Y, Math.Max(node.Bounds.Right, ClientSize.Width), node.Bounds.Height);
+                if (row % 2 == 1 && !AlternateRowColor.IsEmpty)
+                    using (var alternate = new SolidBrush(AlternateRowColor)) g.FillRectangle(alternate, full);
                 renderer.DrawNodeBackground(new NodeRendererEventArgs(g, node, full, style));
                 var selBounds = SelectionBoxStyle == eSelectionStyle.FullRowSelect ? full : node.ContentBounds;
                 if (HotTracking && node == HotNode) renderer.DrawHotTracking(new SelectionRendererEventArgs(g, node, selBounds, SelectionBoxStyle, Focused));
@@ -525,6 +535,10 @@ namespace DevComponents.AdvTree
                 }
                 row++;
             }
+            if (GridColumnLines && HeaderHeight > 0)
+                using (var pen = new Pen(GridLinesColor.IsEmpty ? SystemColors.ControlLight : GridLinesColor))
+                    foreach (var c in Columns.Where(c => c.Visible))
+                        g.DrawLine(pen, c.Bounds.Right - 1, HeaderHeight, c.Bounds.Right - 1, AutoScrollMinSize.Height);
             g.ResetTransform();
             if (HeaderHeight > 0)
             {

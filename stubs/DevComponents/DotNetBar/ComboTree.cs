@@ -56,6 +56,11 @@ namespace DevComponents.DotNetBar.Controls
         public string LicenseKey { get; set; }
         public string WatermarkText { get; set; }
         public Editors.InputButtonSettings ButtonDropDown { get; } = new Editors.InputButtonSettings { Visible = true };
+        public Editors.InputButtonSettings ButtonClear { get; } = new Editors.InputButtonSettings();
+        public Editors.InputButtonSettings ButtonCustom { get; } = new Editors.InputButtonSettings();
+        public Editors.InputButtonSettings ButtonCustom2 { get; } = new Editors.InputButtonSettings();
+        /// <summary>The width of the drop-down; 0 drops it down as wide as the combo.</summary>
+        public int DropDownWidth { get; set; }
 
         public event EventHandler SelectedIndexChanged;
 
@@ -75,7 +80,7 @@ namespace DevComponents.DotNetBar.Controls
         public void UpdateTreeSize()
         {
             var host = dropDown.Items[0];
-            host.Size = new Size(Math.Max(Width, 150), 200);
+            host.Size = new Size(Math.Max(DropDownWidth > 0 ? DropDownWidth : Width, 150), 200);
         }
 
         public void ShowDropDown()

@@ -381,6 +381,8 @@ namespace DevComponents.DotNetBar.Controls
         public Color DisabledBackColor { get; set; }
         public bool FocusCuesEnabled { get; set; } = true;
         public bool PopupCloseButtonVisible { get; set; }
+        public bool AutoItemHeight { get; set; } = true;
+        public Color FocusHighlightColor { get; set; }
 
         /// <summary>Comma separated property names of the data items shown as the columns of the drop-down.</summary>
         public string DropDownColumns { get; set; } = "";

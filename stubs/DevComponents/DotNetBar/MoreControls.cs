@@ -573,6 +573,26 @@ namespace DevComponents.DotNetBar
 
         public void RefreshPropertyValues() { Refresh(); }
 
+        public AdvPropertyGridAppearance Appearance { get; } = new AdvPropertyGridAppearance();
+        /// <summary>This grid has no search box; the setting is kept.</summary>
+        public bool SearchBoxVisible { get; set; } = true;
+
+        /// <summary>Disabled hides the grid's help panel; the other kinds show it.</summary>
+        public ePropertyGridHelpType HelpType
+        {
+            get => HelpVisible ? ePropertyGridHelpType.Panel : ePropertyGridHelpType.Disabled;
+            set => HelpVisible = value != ePropertyGridHelpType.Disabled;
+        }
+
+        /// <summary>Called with the property's name after the user changed a property's value.</summary>
+        protected virtual void OnPropertyValueChanged(string propertyName) { }
+
+        protected override void OnPropertyValueChanged(PropertyValueChangedEventArgs e)
+        {
+            base.OnPropertyValueChanged(e);
+            OnPropertyValueChanged(e.ChangedItem?.PropertyDescriptor?.Name);
+        }
+
         /// <summary>Describes an object with its properties renamed, hidden or made read-only by the settings.</summary>
         private sealed class SettingsDescriptor : CustomTypeDescriptor
         {
@@ -603,6 +623,34 @@ namespace DevComponents.DotNetBar
 
             public override PropertyDescriptorCollection GetProperties() => GetProperties(null);
         }
+    }
+
+    public class AdvPropertyGridAppearance
+    {
+        public Image PropertyValueErrorImage { get; set; }
+    }
+
+    /// <summary>A node of a property grid's tree, holding a property; as the editors' service it drops
+    /// a control down under the node. This grid is a Windows Forms property grid, which hands its editors
+    /// its own service, so nothing here creates property nodes.</summary>
+    public class PropertyNode : AdvTree.Node, System.Windows.Forms.Design.IWindowsFormsEditorService
+    {
+        private ToolStripDropDown dropDown;
+
+        public void DropDownControl(Control control)
+        {
+            if (control == null) return;
+            dropDown = new ToolStripDropDown();
+            dropDown.Items.Add(new ToolStripControlHost(control));
+            var host = TreeControl;
+            if (host != null) dropDown.Show(host, new Point(Bounds.Left, Bounds.Bottom));
+            else dropDown.Show(Cursor.Position);
+            while (dropDown.Visible) Application.DoEvents();
+        }
+
+        public void CloseDropDown() => dropDown?.Close();
+
+        public DialogResult ShowDialog(Form dialog) => dialog.ShowDialog();
     }
 
     public class AdvPropertyGridLocalization

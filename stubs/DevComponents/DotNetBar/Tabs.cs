@@ -215,6 +215,21 @@ namespace DevComponents.DotNetBar
     {
         public bool AutoSelectAttachedControl { get; set; } = true;
         public Image TabCloseButtonHot { get; set; }
+
+        /// <summary>Raised after another tab was selected, with the tab left and the tab selected.</summary>
+        public new event EventHandler<SuperTabStripSelectedTabChangedEventArgs> SelectedTabChanged;
+
+        protected override void OnSelectedTabChanged(SelectedTabChangedEventArgs e)
+        {
+            var args = new SuperTabStripSelectedTabChangedEventArgs(e.OldValue, e.NewValue);
+            base.OnSelectedTabChanged(args);
+            SelectedTabChanged?.Invoke(this, args);
+        }
+    }
+
+    public class SuperTabStripSelectedTabChangedEventArgs : SelectedTabChangedEventArgs
+    {
+        public SuperTabStripSelectedTabChangedEventArgs(BaseItem oldValue, BaseItem newValue) : base(oldValue, newValue) { }
     }
 
     /// <summary>A tab of a SuperTabControl.</summary>

@@ -183,6 +183,7 @@ namespace DevComponents.DotNetBar.SuperGrid
         public bool KeepRowsSorted { get; set; } = true;
         public bool EnableFiltering { get; set; }
         public bool EnableColumnFiltering { get; set; }
+        public bool EnableRowFiltering { get; set; }
         public bool EnsureVisibleAfterGrouping { get; set; } = true;
         public bool FocusCuesEnabled { get; set; } = true;
         public bool AutoExpandSetGroup { get; set; }

@@ -72,6 +72,19 @@ Namespace CAD
             End Using
         End Sub
 
+        <Fact>
+        Public Sub PathWrittenToStreamReadsBackWithItsPointsAndColour()
+            Dim path As New CADLinearPath(New List(Of Point3) From {New Point3(0, 0, 0), New Point3(5, 1, -2), New Point3(6, 1, -2)}, Color.FromArgb(128, 1, 2, 3))
+            Using stream As New IO.MemoryStream()
+                path.writeToStream(stream, calmeZo.Aegis.Base.Version.MostRecent)
+                stream.Position = 0
+                Dim read As New CADLinearPath(stream)
+                Assert.Equal(path.points, read.points)
+                Assert.Equal(path.color, read.color)
+                Assert.Equal(stream.Length, stream.Position)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace

@@ -48,6 +48,60 @@ Namespace CalteNor
             End Using
         End Sub
 
+        Private Class Offsets
+            Implements ComponentModel.INotifyPropertyChanged
+            Public Event PropertyChanged As ComponentModel.PropertyChangedEventHandler Implements ComponentModel.INotifyPropertyChanged.PropertyChanged
+            Private _offset As Double
+            Public Property Offset As Double
+                Get
+                    Return _offset
+                End Get
+                Set(value As Double)
+                    _offset = value
+                    RaiseEvent PropertyChanged(Me, New ComponentModel.PropertyChangedEventArgs(NameOf(Offset)))
+                End Set
+            End Property
+        End Class
+
+        <Fact>
+        Public Sub UnitInputBoundByValueCarriesEntriesAndItsEmptyState()
+            ' As the ring-outline and reflection forms bind their inputs.
+            Dim input As New DoubleUnitInput3() With {.DisplayedDigits = 2, .isInfinityDisplayed = False,
+                .WhenUserEntersEmptyValue = DoubleUnitInput3.EmptyStateValue.NegativeInfinity}
+            Dim model As New Offsets() With {.Offset = 1.5}
+            Using form = Host(input)
+                input.DataBindings.Add(New Binding(NameOf(input.Value), model, NameOf(model.Offset), True, DataSourceUpdateMode.OnPropertyChanged))
+                Dim box = InputBox(input)
+                Assert.Equal("1.50", box.Text)
+
+                box.Text = "2"
+                form.ValidateChildren()
+                Assert.Equal(2.0, model.Offset)
+
+                ' Emptied, the input holds negative infinity and shows nothing.
+                box.Text = ""
+                form.ValidateChildren()
+                Assert.Equal(Double.NegativeInfinity, model.Offset)
+                Assert.Equal("", box.Text)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ColumnShowsTheUnitPickedForItWhileTheGridIsColumnSpecific()
+            Dim column As New GridColumnDoubleWithUnits("Length") With {
+                .UnitConverter = New LengthConverter(LengthConverter.IDX_m, LengthConverter.IDX_m),
+                .DefaultMetricUnit = LengthConverter.IDX_m, .DefaultImperialUnit = LengthConverter.IDX_ft}
+            Dim grid As New AwesomeSupergrid()
+            grid.PrimaryGrid.Columns.Add(column)
+            grid.Units = AwesomeGridEnumerations.GridUnits.ColumnSpecific
+            column.ColumnSpecificUnit = LengthConverter.IDX_mm
+            Assert.Equal(LengthConverter.IDX_mm, column.DisplayUnit)
+            grid.Units = AwesomeGridEnumerations.GridUnits.Metric
+            Assert.Equal(LengthConverter.IDX_m, column.DisplayUnit)
+            grid.Units = AwesomeGridEnumerations.GridUnits.ColumnSpecific
+            Assert.Equal(LengthConverter.IDX_mm, column.DisplayUnit)
+        End Sub
+
         <Fact>
         Public Sub DashStylePickerReturnsTheStylePicked()
             Dim picker As New DashStyleItem() With {.SelectedDashStyle = DashStyle.Dot}

@@ -29,3 +29,9 @@ Namespace UU_IO.Core
         Inherits Global.a.bn
     End Class
 End Namespace
+
+Namespace calmeZo.Aegis.Base
+    Friend Class UberbaseProvider
+        Inherits Global.a.bn
+    End Class
+End Namespace
