@@ -54,7 +54,7 @@ Public Class AbstractTreeBasedOptionsSection
     End Sub
 
     Public Overridable Sub OnDisposeControl()
-        If Not _settings Is Nothing Then RemoveNestedPropertyChangedHandlers(_settings, AddressOf OnPropertyChanged)
+        If Not _settings Is Nothing Then _settings.RemoveNestedPropertyChangedHandlers(AddressOf OnPropertyChanged)
 
         ' _subSections must be assigned before this runs.
         For Each section In _subSections

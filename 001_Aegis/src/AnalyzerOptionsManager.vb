@@ -113,10 +113,9 @@ Public Class AnalyzerOptionsManager : Implements INotifyPropertyChanged
     ' = Respond to other changes
     ' =========================================================================================================
     Private Sub OnScenarioPropertyChanged(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
-        ' PropertyName is compared with resource string values, so the name the scenario raises
-        ' must equal the resource text exactly. Every other property name is ignored.
+        ' Only a change to the costs applied is handled. Every other property name is ignored.
         Select Case e.PropertyName
-            Case My.Resources.UI_Strings.PN_CostsApplied
+            Case Scenario.PI_COSTS_APPLIED
                 UpdateScenarioLicense(_SelectedLicense, _SelectedScenario)
         End Select
     End Sub
@@ -125,7 +124,7 @@ Public Class AnalyzerOptionsManager : Implements INotifyPropertyChanged
         Select Case e.PropertyName
             ' Only a change to the generated field is handled, because that is the only blast
             ' state the field buttons depend on besides the license.
-            Case My.Resources.UI_Strings.PN_GeneratedField
+            Case Blast.FIELD_PROPERTY_IDENTIFIER
                 UpdateBlastLicense(_SelectedLicense, _SelectedBlast)
         End Select
     End Sub
@@ -135,12 +134,12 @@ Public Class AnalyzerOptionsManager : Implements INotifyPropertyChanged
             ' A license change in the settings is taken as the new current license and triggers
             ' the full refresh. The assignment on the next line is repeated by
             ' UpdateCurrentLicense, so either one alone keeps the field current.
-            Case My.Resources.UI_Strings.str_License_changed_2
+            Case GlobalSettings.PI_LICENSE
                 _SelectedLicense = _Settings.License
                 UpdateCurrentLicense(_SelectedLicense)
             ' A ShowFields change only flips the view-field caption between its display and hide
             ' texts. The enabled state and icon do not depend on it.
-            Case My.Resources.UI_Strings.PN_ShowFields
+            Case GlobalSettings.PI_SHOW_FIELDS
                 UpdateGlobalSettingsLicense(_SelectedLicense, _Settings)
         End Select
     End Sub

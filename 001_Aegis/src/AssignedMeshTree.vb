@@ -11,10 +11,24 @@ Public Class AssignedMeshTree
 
     Partial Private Class RingNode : Inherits Node
         Public ReadOnly Property RingEntity As RingEntity
+
+        ''' <summary>The ring under its local name, marked with its assignment colour.</summary>
+        Sub New(ByVal ring As RingEntity, color As Color)
+            RingEntity = ring
+            Me.Image = UU_GRES.GRES.UniversalCad.Legend.Legend.GetLegendBitmap(DevComponents.DotNetBar.eSymbolSet.Mathematical8ClosedFill, color, Color.Black, 16, 16)
+            Me.Text = ring.LocalName
+        End Sub
     End Class
 
     Partial Private Class MeshNode : Inherits Node
         Public ReadOnly Property Mesh As AegisMesh
+
+        ''' <summary>The mesh under its name, marked with its colour.</summary>
+        Sub New(ByVal mesh As AegisMesh)
+            Me.Mesh = mesh
+            Me.Image = UU_GRES.GRES.UniversalCad.Legend.Legend.GetLegendBitmap(DevComponents.DotNetBar.eSymbolSet.Mathematical8ClosedFill, mesh.BaseColor, Color.Black, 16, 16)
+            Me.Text = mesh.Name
+        End Sub
     End Class
 
     Private _AssignedMeshes As List(Of MeshNode)

@@ -94,11 +94,11 @@ Public Class AttenuationChartOptionsSection2
         Dim selected_unit As UnitEnumerations.GeneralUnitType = cbo_units.SelectedEnumValue
 
         ' Current follows the active project's Metric flag instead of a fixed choice.
-        If selected_unit = UnitEnumerations.GeneralUnitType.GeneralUnitType_Current Then
+        If selected_unit = UnitEnumerations.GeneralUnitType.Project Then
             chart_control.DisplayBaseUnits = _global.ActiveProject.Metric
         Else
             ' Any other selection sets DisplayBaseUnits to True only when it is Metric.
-            chart_control.DisplayBaseUnits = selected_unit = UnitEnumerations.GeneralUnitType.GeneralUnitType_Metric
+            chart_control.DisplayBaseUnits = selected_unit = UnitEnumerations.GeneralUnitType.Metric
         End If
 
     End Sub

@@ -1345,7 +1345,7 @@ Partial Class AttenuationControl
         Me.btn_options.ShowChartOptions = True
         Me.btn_options.ShowPressureScale = True
         Me.btn_options.ShowUnitSelectors = False
-        Me.btn_options.Units = UUBase.Common.Enumerations.UnitEnumerations.DisplayUnitType.[Default]
+        Me.btn_options.Units = UUBase.Common.Enumerations.UnitEnumerations.DisplayUnitType.Project
         '
         'btn_copy
         '

@@ -5,7 +5,7 @@ Partial Public Class AttenuationControl
 
     Private Sub UpdateKValueWarning()
         ' Only negative values count as errors; zero is shown as normal.
-        dui_k_value_intercept.DisplayState = If(Controller.KValue < 0, CalteNor.IDisplayErrorHighlight.State.Error, CalteNor.IDisplayErrorHighlight.State.Normal)
+        dui_k_value_intercept.DisplayState = If(Controller.KValue < 0, CalteNor.IDisplayErrorHighlight.State.Errors, CalteNor.IDisplayErrorHighlight.State.Normal)
         lbl_intercept_warning.Text = My.Resources.UI_Strings.str_the_Calcaulated_intercept_value
         ' The text is set on every call, but only visibility depends on the value, so the label
         ' shows only while KValue is negative.
@@ -13,7 +13,7 @@ Partial Public Class AttenuationControl
     End Sub
 
     Private Sub UpdateBValueWarning()
-        dui_b_value_slope.DisplayState = If(Controller.BValue < 0, CalteNor.IDisplayErrorHighlight.State.Error, CalteNor.IDisplayErrorHighlight.State.Normal)
+        dui_b_value_slope.DisplayState = If(Controller.BValue < 0, CalteNor.IDisplayErrorHighlight.State.Errors, CalteNor.IDisplayErrorHighlight.State.Normal)
         lbl_slope_warning.Text = My.Resources.UI_Strings.str_Slope_value_is_invalid_please_enter
         ' The label shows only while BValue is negative; zero is accepted.
         lbl_slope_warning.Visible = Controller.BValue < 0
@@ -142,7 +142,7 @@ Partial Public Class AttenuationControl
 
         ' Grid and chart both read the digit count back from the controller, so they follow
         ' whatever value it settles on.
-        Me.ChangeNumberOfDecimals(Controller.NumDecimalDigits)
+        ControlExtensions.ChangeNumberOfDecimals(Me, Controller.NumDecimalDigits)
 
         DoubleLogChartControl1.DisplayedDigits = Controller.NumDecimalDigits
 
@@ -152,7 +152,7 @@ Partial Public Class AttenuationControl
 
         Controller.IncreaseDecimalDigits()
 
-        Me.ChangeNumberOfDecimals(Controller.NumDecimalDigits)
+        ControlExtensions.ChangeNumberOfDecimals(Me, Controller.NumDecimalDigits)
 
         DoubleLogChartControl1.DisplayedDigits = Controller.NumDecimalDigits
 
@@ -163,7 +163,7 @@ Partial Public Class AttenuationControl
         Me.Units = Me.btn_options.Units
 
         UpdateUnitsOfMeasure()
-        Me.ShowUnitSelectors(btn_options.ShowUnitSelectors)
+        ControlExtensions.ShowUnitSelectors(Me, btn_options.ShowUnitSelectors)
 
         If Me.Units <> UUBase.Common.Enumerations.UnitEnumerations.DisplayUnitType.Mixed Then
             ' Bench always shows base units; Base shows them only when DisplayBaseUnits is also
@@ -181,7 +181,7 @@ Partial Public Class AttenuationControl
 
     Private Sub btn_options_show_trailing_zeroes_checked_changed(sender As Object, e As EventArgs)
 
-        Me.ShowTrailingZeros(btn_options.ShowTrailingZeroesChecked)
+        ControlExtensions.ShowTrailingZeros(Me, btn_options.ShowTrailingZeroesChecked)
 
     End Sub
 

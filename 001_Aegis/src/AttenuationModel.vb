@@ -41,7 +41,7 @@ Public Class AttenuationModel
         End Get
         Set(value As Boolean)
             _IsPPVDataEntry = value
-            OnPropertyChanged(Attenuation.PI_IS_PPV_DATA_ENTRY)
+            OnPropertyChanged(PI_IS_PPV_DATA_ENTRY)
         End Set
     End Property
 
@@ -53,7 +53,7 @@ Public Class AttenuationModel
         End Get
         Set(value As Boolean)
             _IsPPVShownInGraph = value
-            OnPropertyChanged(Attenuation.PI_IS_PPV_SHOWN_IN_GRAPH)
+            OnPropertyChanged(PI_IS_PPV_SHOWN_IN_GRAPH)
         End Set
     End Property
 
@@ -65,7 +65,7 @@ Public Class AttenuationModel
         End Get
         Set(value As Boolean)
             _IsSimpleDataEntry = value
-            OnPropertyChanged(Attenuation.PI_IS_SIMPLE_DATA_ENTRY)
+            OnPropertyChanged(PI_IS_SIMPLE_DATA_ENTRY)
         End Set
     End Property
 
@@ -77,7 +77,7 @@ Public Class AttenuationModel
         End Get
         Set(value As Boolean)
             _IsCustomDataEntry = value
-            OnPropertyChanged(Attenuation.PI_IS_CUSTOM_DATA_ENTRY)
+            OnPropertyChanged(PI_IS_CUSTOM_DATA_ENTRY)
         End Set
     End Property
 

@@ -343,6 +343,11 @@ Partial Public Class BMEVolumeAssignmentController
         Inherits EventArgs
         Public Property Meshes As AegisMeshList
         Public Property GroupName As String
+
+        Public Sub New(meshes As AegisMeshList, groupName As String)
+            Me.Meshes = meshes
+            Me.GroupName = groupName
+        End Sub
     End Class
 
     Public Overridable Sub RequestMeshExport()

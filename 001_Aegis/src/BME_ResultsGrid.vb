@@ -34,10 +34,10 @@ Partial Public Class BME_ResultsGrid
         PrimaryGrid.DataSource = _resultsList
         ' The converters treat the metric units as their source. UpdateDisplayUnits picks the
         ' target unit for each row.
-        _lengthConverter = New LengthConverter(LengthUnits.Meters)
-        _weightConverter = New WeightConverter(WeightUnits.Tonnes)
-        _volumeConverter = New VolumeConverter(VolumeUnits.Cubic_Meters)
-        _densityConverter = New DensityConverter(DensityUnits.Kilograms_Per_Cubic_Meter)
+        _lengthConverter = New LengthConverter(Length.Unit.Meter, Length.Unit.Meter)
+        _weightConverter = New WeightConverter(Weight.Unit.MetricTons, Weight.Unit.MetricTons)
+        _volumeConverter = New VolumeConverter(Volume.Unit.CubicMeters, Volume.Unit.CubicMeters)
+        _densityConverter = New DensityConverter(Density.Unit.KilogramsPerCubicMetre, Density.Unit.KilogramsPerCubicMetre)
     End Sub
 
     ''' <summary>
@@ -143,22 +143,22 @@ Partial Public Class BME_ResultsGrid
             _resultLength.UnitConverter = _lengthConverter
             ' Base units are metric. Otherwise length shows in feet, tonnage in short tons and
             ' volume in cubic feet.
-            _resultLength.DisplayUnit = If(DisplayBaseUnits, CInt(LengthUnits.Meters), CInt(LengthUnits.Feet))
+            _resultLength.DisplayUnit = If(DisplayBaseUnits, CInt(Length.Unit.Meter), CInt(Length.Unit.Foot))
             _resultLength.UpdateDisplayedValues()
         End If
         If _resultTonnage IsNot Nothing Then
             _resultTonnage.UnitConverter = _weightConverter
-            _resultTonnage.DisplayUnit = If(DisplayBaseUnits, CInt(WeightUnits.Tonnes), CInt(WeightUnits.Shorttons))
+            _resultTonnage.DisplayUnit = If(DisplayBaseUnits, CInt(Weight.Unit.MetricTons), CInt(Weight.Unit.ShortTons))
             _resultTonnage.UpdateDisplayedValues()
         End If
         If _resultVolume IsNot Nothing Then
             _resultVolume.UnitConverter = _volumeConverter
-            _resultVolume.DisplayUnit = If(DisplayBaseUnits, CInt(VolumeUnits.Cubic_Meters), CInt(VolumeUnits.Cubic_Feet))
+            _resultVolume.DisplayUnit = If(DisplayBaseUnits, CInt(Volume.Unit.CubicMeters), CInt(Volume.Unit.CubicFeet))
             _resultVolume.UpdateDisplayedValues()
         End If
         If _resultDensity IsNot Nothing Then
             _resultDensity.UnitConverter = _densityConverter
-            _resultDensity.DisplayUnit = If(DisplayBaseUnits, CInt(DensityUnits.Kilograms_Per_Cubic_Meter), CInt(DensityUnits.Tonnes_Per_Cubic_Meter))
+            _resultDensity.DisplayUnit = If(DisplayBaseUnits, CInt(Density.Unit.KilogramsPerCubicMetre), CInt(Density.Unit.TonnesPerCubicMeter))
             _resultDensity.UpdateDisplayedValues()
         End If
     End Sub
@@ -178,6 +178,18 @@ Partial Public Class BME_ResultsGrid
         Private _valueDouble As Double
         Private _text As String
         Private _isValueString As Boolean
+
+        ''' <summary>
+        ''' A row named text holding value. A value string (a count) is shown as it is, without units
+        ''' or decimals; any other value is formatted with the row's unit and digits.
+        ''' </summary>
+        Public Sub New(text As String, value As Double, isValueString As Boolean)
+            _text = text
+            _displayName = text
+            _valueDouble = value
+            _isValueString = isValueString
+            _value = If(isValueString, value.ToString(), value.FormatDecimal(Me))
+        End Sub
 
         Public Property DisplayName As String
             Get

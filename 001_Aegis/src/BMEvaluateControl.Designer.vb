@@ -315,7 +315,7 @@ Partial Class BMEvaluateControl
         resources.ApplyResources(Me.SelectAllButton, "SelectAllButton")
         Me.SelectAllButton.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.SelectAllButton.Enabled = False
-        Me.SelectAllButton.Image = My.Resources.ImageLibrary.select_all_16x16
+        Me.SelectAllButton.Image = My.Resources.select_all_16x16
         Me.SelectAllButton.Name = "SelectAllButton"
         '
         'SelectNoneButton
@@ -323,7 +323,7 @@ Partial Class BMEvaluateControl
         resources.ApplyResources(Me.SelectNoneButton, "SelectNoneButton")
         Me.SelectNoneButton.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.SelectNoneButton.Enabled = False
-        Me.SelectNoneButton.Image = My.Resources.ImageLibrary.select_none_16x16
+        Me.SelectNoneButton.Image = My.Resources.select_none_16x16
         Me.SelectNoneButton.Name = "SelectNoneButton"
         '
         'InvertSelectionButton
@@ -331,7 +331,7 @@ Partial Class BMEvaluateControl
         resources.ApplyResources(Me.InvertSelectionButton, "InvertSelectionButton")
         Me.InvertSelectionButton.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
         Me.InvertSelectionButton.Enabled = False
-        Me.InvertSelectionButton.Image = My.Resources.ImageLibrary.select_invert_16x16
+        Me.InvertSelectionButton.Image = My.Resources.select_invert_16x16
         Me.InvertSelectionButton.Name = "InvertSelectionButton"
         '
         'attributesLabel

@@ -179,6 +179,11 @@ Public Class BestFitModule
         Private _ratio As Double
         Private _message As String
 
+        Public Sub New(ratio As Double, message As String)
+            _ratio = ratio
+            _message = message
+        End Sub
+
         Public ReadOnly Property Message As String
             Get
                 Return _message

@@ -181,7 +181,7 @@ Public Class BlastAllCostTableHeader
             Case TableField.Blank
                 'Do nothing
             Case TableField.Hole
-                Return My.Resources.UI_Strings.str_Hole4
+                Return My.Resources.UI_Strings.str_Hole
             Case TableField.PrimingPoint
                 Return My.Resources.UI_Strings.str_Priming_Point4
             Case TableField.Ring

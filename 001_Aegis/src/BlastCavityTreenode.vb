@@ -1,13 +1,19 @@
 Imports UUBase
 
 Public Class BlastCavityTreeNode
-    Inherits ProjectTree.NodeClass.GenericProjectTreeNode(Of Common.Core.Blast)
+    Inherits ProjectTree.NodeClass.GenericProjectTreeNode(Of UUBase.Common.Core.Blast)
     Implements ProjectTree.NodeClass.ISupportsActions
 
     Private globals As GlobalSettings
 
     Public Shared ReadOnly ADD_TO_DRAWING_COMMAND As String = calmeZo.GlobalResources.Localizable.Controls.ProjectTree.ProjectTreeStrings.str_AddBreakWireframesToDrawning
 
+
+    ''' <summary>The node of a blast whose cavity is worked out; its text is the blast's ID.</summary>
+    Public Sub New(blast As UUBase.Common.Core.Blast, globalSettings As GlobalSettings)
+        MyBase.New(String.Empty, blast, True)
+        globals = globalSettings
+    End Sub
 
     Public ReadOnly Property Actions As IEnumerable(Of ProjectTree.NodeClass.ISupportsActions.Action) Implements ProjectTree.NodeClass.ISupportsActions.Actions
         Get

@@ -18,6 +18,12 @@ Public Class BlastColorTreeControl
         Inherits Node
 
         Protected ScenarioCell As Cell
+
+        Public Sub New(scenario As Scenario)
+            MyBase.New(scenario.ID)
+            ScenarioCell = Cells(0)
+            Editable = False
+        End Sub
     End Class
 
     Partial Private Class RingSetNode
@@ -31,6 +37,15 @@ Public Class BlastColorTreeControl
         Public Shadows event DoubleClick As RingsetChangeEventHandler
 
         Public ReadOnly Property RingSet As RingSet
+
+        ''' <summary>A ring set's node; only the active ring set's node is enabled.</summary>
+        Public Sub New(ringSet As RingSet, isActive As Boolean)
+            MyBase.New(ringSet.ID)
+            Me.RingSet = ringSet
+            RingSetCell = Cells(0)
+            Editable = False
+            Enabled = isActive
+        End Sub
 
         Protected Overrides Sub OnNodeDoubleClick(e As EventArgs)
             MyBase.OnNodeDoubleClick(e)
@@ -72,6 +87,39 @@ Public Class BlastColorTreeControl
                 Return _blast
             End Get
         End Property
+
+        ''' <summary>
+        ''' A blast's row: its name (editable), colour, visibility and index, and its context menu,
+        ''' whose Assign item follows the tree's SelectedChargesAvailable.
+        ''' </summary>
+        Public Sub New(blast As Blast, owner As BlastColorTreeControl)
+            _blast = blast
+            Cells.Clear()
+            BlastNameCell = New BlastNameCell(blast.Id)
+            BlastColorCell = New BlastColorCell(blast.Color)
+            BlastVisibleCell = New Cell(String.Empty) With {.CheckBoxVisible = True, .Checked = blast.Visible}
+            BlastCell = New Cell(blast.Index.ToString()) With {.Editable = False}
+            Cells.AddRange({BlastNameCell, BlastColorCell, BlastVisibleCell, BlastCell})
+            AddHandler BlastNameCell.TextChanged, AddressOf blastNameCell_TextChanged
+            AddHandler BlastColorCell.SelectedColorChanged, AddressOf BlastColorCell_SelectedColorChanged
+            AddHandler blast.PropertyChanged, AddressOf Blast_PropertyChanged
+
+            PopupMenuItem = New TreeNodeMenuPopup()
+            AddHandler PopupMenuItem.MenuItemVisible.Click, AddressOf MenuItemActions_ShowHide
+            AddHandler PopupMenuItem.MenuItemClear.Click, AddressOf MenuItemActions_Clear
+            AddHandler PopupMenuItem.MenuItemAssign.Click, AddressOf MenuItemActions_Assign
+            AddHandler PopupMenuItem.MenuItemRemove.Click, AddressOf MenuItemActions_Remove
+            AddHandler PopupMenuItem.MenuItemHideOthers.Click, AddressOf MenuItemActions_HideOthers
+            AddHandler PopupMenuItem.MenuItemMerge.Click, AddressOf MenuItemActions_Merge
+            ContextMenu = PopupMenuItem
+            If owner IsNot Nothing Then
+                PopupMenuItem.SelectedChargesAvailable = owner.SelectedChargesAvailable
+                AddHandler owner.PropertyChanged, Sub(sender, e)
+                                                      If e.PropertyName = PI_SELECTED_CHARGES_AVAILABLE Then PopupMenuItem.SelectedChargesAvailable = owner.SelectedChargesAvailable
+                                                  End Sub
+            End If
+            UpdateNameAndVisibleCellState()
+        End Sub
 
         Protected Overrides Sub OnBeforeCellCheck(cell As Cell, e As AdvTreeCellBeforeCheckEventArgs)
             MyBase.OnBeforeCellCheck(cell, e)
@@ -214,6 +262,18 @@ Public Class BlastColorTreeControl
         Public Property MenuItemHideOthers As ButtonItem
 
         Public Property MenuItemMerge As ButtonItem
+
+        ''' <summary>The blast's menu: show or hide, hide the others, assign, clear, remove, merge.</summary>
+        Public Sub New()
+            MenuItemVisible = New ButtonItem("MenuItemVisible", My.Resources.UI_Strings.str_Visible)
+            MenuItemHideOthers = New ButtonItem("MenuItemHideOthers", My.Resources.UI_Strings.str_Hide_Other_Blasts)
+            MenuItemAssign = New ButtonItem("MenuItemAssign", My.Resources.UI_Strings.str_Assign_Selected_Charges_to_Blast) With {.BeginGroup = True}
+            MenuItemClear = New ButtonItem("MenuItemClear", My.Resources.UI_Strings.str_Clear)
+            MenuItemRemove = New ButtonItem("MenuItemRemove", My.Resources.UI_Strings.str_Remove)
+            MenuItemMerge = New ButtonItem("MenuItemMerge", My.Resources.UI_Strings.str_Merge) With {.BeginGroup = True}
+            SubItems.AddRange({MenuItemVisible, MenuItemHideOthers, MenuItemAssign, MenuItemClear, MenuItemRemove, MenuItemMerge})
+            SelectedChargesAvailable = False
+        End Sub
     End Class
 
     Private Class BlastNameCell
@@ -241,6 +301,15 @@ Public Class BlastColorTreeControl
         Public Event SelectedColorChanged As BlastColorCellEventHandler
         Private WithEvents _colorPicker As CustomColorPickerButton
 
+        Public Sub New(color As Drawing.Color)
+            MyBase.New(String.Empty)
+            Editable = False
+            _colorPicker = New CustomColorPickerButton()
+            _colorPicker.SelectedColor = color
+            HostedControl = _colorPicker
+            AddHandler _colorPicker.SelectedColorChanged, AddressOf _colorPicker_SelectedColorChanged
+        End Sub
+
         Public Sub SetColor(value As Drawing.Color)
             _colorPicker.SelectedColor = value
         End Sub
@@ -253,6 +322,10 @@ Public Class BlastColorTreeControl
             Inherits EventArgs
 
             Public ReadOnly Property SelectedColor As Drawing.Color
+
+            Public Sub New(selectedColor As Drawing.Color)
+                Me.SelectedColor = selectedColor
+            End Sub
         End Class
 
         Public Delegate Sub BlastColorCellEventHandler(sender As Object, e As BlastColorCellEventArgs)
@@ -266,12 +339,20 @@ Public Class BlastColorTreeControl
         Inherits EventArgs
 
         Public ReadOnly Property RingSet As RingSet
+
+        Public Sub New(ringSet As RingSet)
+            Me.RingSet = ringSet
+        End Sub
     End Class
 
     Partial Public Class BlastChangeEventArgs
         Inherits EventArgs
 
         Public ReadOnly Property Blast As Blast
+
+        Public Sub New(blast As Blast)
+            Me.Blast = blast
+        End Sub
     End Class
 
     Partial Public Class BlastNameChangeEventArgs
@@ -279,6 +360,11 @@ Public Class BlastColorTreeControl
 
         Public ReadOnly Property Blast As Blast
         Public ReadOnly Property NewName As String
+
+        Public Sub New(blast As Blast, newName As String)
+            Me.Blast = blast
+            Me.NewName = newName
+        End Sub
 
     End Class
 
@@ -288,6 +374,11 @@ Public Class BlastColorTreeControl
         Public ReadOnly Property Color As Color
 
         Public ReadOnly Property Blast As Blast
+
+        Public Sub New(blast As Blast, color As Color)
+            Me.Blast = blast
+            Me.Color = color
+        End Sub
     End Class
 
 #End Region

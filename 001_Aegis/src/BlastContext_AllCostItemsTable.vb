@@ -15,6 +15,16 @@ Imports calmeZo.Utilities
 Public Class BlastContext_AllCostItemsTable
     Inherits GenericSortableTableItem(Of BlastAllCostTableHeader.TableField)
 
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
 #Region "Properties"
 
 
@@ -125,7 +135,7 @@ Public Class BlastContext_AllCostItemsTable
                 If toreturn Is Nothing Then
                     'if we didnt get a valid return value, estimate we had a sorting error
                     'this option should be ok since nullreturn only occurs after catching a sort error
-                    errMessage = UI_Strings.str_Error_during_sorting
+                    errMessage = My.Resources.UI_Strings.str_Error_during_sorting
                 End If
                 If Not String.IsNullOrEmpty(errMessage) Then
                     Return CostModelTableItemHelper.ProcessErrors(errMessage, _headers.ToList)
@@ -172,7 +182,7 @@ Public Class BlastContext_AllCostItemsTable
 
     Public Overrides ReadOnly Property tableName As String
         Get
-            Return UI_Strings.str_Blast_All_Costs
+            Return My.Resources.UI_Strings.str_Blast_All_Costs
         End Get
     End Property
 
@@ -185,7 +195,7 @@ Public Class BlastContext_AllCostItemsTable
 
     Public Overrides ReadOnly Property ItemName As String
         Get
-            Return UI_Strings.str_Advanced_Costing_Blast
+            Return My.Resources.UI_Strings.str_Advanced_Costing_Blast
         End Get
     End Property
 
@@ -221,13 +231,13 @@ Public Class BlastContext_AllCostItemsTable
         MyBase.buildPropertySettingsList()
 
         ' Read-only because the symbol comes from the applied cost model.
-        Dim currency = New PropertySettings(PI_CURRENCY_SYMBOL) With {.DisplayName = UI_Strings.str_Cost_Model_Currency,
-                                                                     .Category = UI_Strings.str_Options,
+        Dim currency = New PropertySettings(PI_CURRENCY_SYMBOL) With {.DisplayName = My.Resources.UI_Strings.str_Cost_Model_Currency,
+                                                                     .Category = My.Resources.UI_Strings.str_Options,
                                                                      .ReadOnly = True}
         _propertySettingsList.Add(currency)
 
-        Dim displayedUnitsSettings = New PropertySettings(PI_DISPLAYED_UNIT) With {.DisplayName = UI_Strings.str_Cost_Units}
-        displayedUnitsSettings.Category = UI_Strings.str_Options
+        Dim displayedUnitsSettings = New PropertySettings(PI_DISPLAYED_UNIT) With {.DisplayName = My.Resources.UI_Strings.str_Cost_Units}
+        displayedUnitsSettings.Category = My.Resources.UI_Strings.str_Options
         _propertySettingsList.Add(displayedUnitsSettings)
 
     End Sub
@@ -241,7 +251,7 @@ Public Class BlastContext_AllCostItemsTable
     Public Overrides Sub ReadFromStream(inputStream As Stream)
         ' A parent format of 3 means the old generic table block follows. WriteVersion1 writes it
         ' right after the parent data, so this read must come before the own version number.
-        If ReadParentFromStream(inputStream, GetType(GenericSortableTableItem(Of BlastAllCostTableHeader.TableField))) = 3 Then
+        If ReadParentFromStream(inputStream, GetType(BlastAllCostTableHeader)) = 3 Then
             ReadOldGenericTableItem(inputStream)
         End If
 
@@ -263,11 +273,11 @@ Public Class BlastContext_AllCostItemsTable
     End Sub
 
     Public Overrides Sub writeToStream(outputStream As Stream, saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
-        ' Releases above VersionOne but below VersionTwoDotTwo have no layout here and throw.
+        ' Releases above Aegis_2021_2 but below Aegis_2021_3 have no layout here and throw.
         Select Case saveAsReleaseVersion
-            Case Version.VersionOne
+            Case calmeZo.Aegis.Base.Version.Aegis_2021_2
                 WriteVersion1(outputStream, saveAsReleaseVersion)
-            Case Is >= Version.VersionTwoDotTwo
+            Case Is >= calmeZo.Aegis.Base.Version.Aegis_2021_3
                 WriteVersion2(outputStream, saveAsReleaseVersion)
             Case Else
                 Throw New VersionToWriteNotSupportedException(Me)

@@ -11,6 +11,16 @@ Imports UUBase.Common.DataStructures
 Partial Public Class BlastContext_ProductTable
     Inherits GenericSortableTableItem(Of BlastProductCostTableHeader.TableField)
 
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
     ''' <summary>
     ''' These constants match the property names CurrencySymbol, Product and DisplayedUnits;
     ''' renaming a property without its constant breaks the property settings and change notices.
@@ -246,7 +256,7 @@ Exit_Point:
         Dim br As BinaryReader
         Dim version As Integer
 
-        If ReadParentFromStream(inputStream, GetType(BaseHoleSortableTableItem)) = 3 Then
+        If ReadParentFromStream(inputStream, GetType(BlastProductCostTableHeader)) = 3 Then
             ReadOldGenericTableItem(inputStream)
         End If
 
@@ -279,13 +289,13 @@ exit_point:
         End If
 
         bw = New BinaryWriter(outputStream)
-        ' Only the first matching case runs, so ActualValue71 gets version 1 even when a later
+        ' Only the first matching case runs, so Aegis_2021_2 gets version 1 even when a later
         ' case would also match.
         Select Case saveAsReleaseVersion
-            Case calmeZo.Aegis.Base.Version.ActualValue71
+            Case calmeZo.Aegis.Base.Version.Aegis_2021_2
                 bw.Write(1)
 
-            Case Is >= calmeZo.Aegis.Base.Version.ReleaseV1
+            Case Is >= calmeZo.Aegis.Base.Version.Aegis_2021_3
                 bw.Write(_CURRENT_VERSION)
             Case Else
                 Throw New VersionToWriteNotSupportedException(Me)
@@ -296,7 +306,7 @@ exit_point:
 
 
         ' This block must stay in step with the flag check and version test in ReadFromStream.
-        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.ReleaseV1 Then
+        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             bw.Write(True)
             WriteFromChild(outputStream, saveAsReleaseVersion)
         End If

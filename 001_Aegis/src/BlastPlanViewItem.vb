@@ -584,6 +584,8 @@ Public Class BlastPlanViewItem
     Protected _compassScale As Single
     Protected _units As UnitType
     Protected _elevationExtents As Tuple(Of Double, Double)
+    Private _elevation As Double
+    Private _relativeElevation As Double
     Protected _ShowHoleLabels As Boolean
     Protected _HoleLabelFont As Font
     Protected _HoleLabelColor As Color
@@ -594,7 +596,7 @@ Public Class BlastPlanViewItem
     Protected _CompassLocation As SectionRenderer2D.CompassLocationChoices
     Protected _minimumHoleSize As Single   ' The minimum hole dimension to draw on the screen - in pixels
     Protected _explosiveOpacity As Double
-    Protected _section2d As RendererBase
+    Protected _section2d As CadRenderer2d
     Protected _UseExplosiveColors As Boolean
     Protected _TimingTextFont As Drawing.Font
     Protected _TimingTextOffset As Point
@@ -606,7 +608,7 @@ Public Class BlastPlanViewItem
     ''' before it, so a new field belongs at the end behind a new version check. When the base block
     ''' is older than version 10, nothing is read here and every field keeps its current value.
     ''' </summary>
-    Public Overrides Sub ReadFromStream(inputStream As IO.Stream)
+    Public Overrides Sub ReadFromStream(inputStream As IO.Stream) Implements IStreamable.Read
         MyBase.ReadFromStream(inputStream)
         If _streamed_base_version >= 10 Then
             ' The reader is not disposed, because disposing a BinaryReader also closes the shared
@@ -695,7 +697,7 @@ Public Class BlastPlanViewItem
     ''' ReadFromStream follows. A new field goes at the end, with a higher version number and a
     ''' matching read branch.
     ''' </summary>
-    Public Overrides Sub writeToStream(outputStream As IO.Stream, saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
+    Public Overrides Sub writeToStream(outputStream As IO.Stream, saveAsReleaseVersion As calmeZo.Aegis.Base.Version) Implements IStreamable.Write
         MyBase.writeToStream(outputStream, saveAsReleaseVersion)
         ' The writer is only flushed, never disposed, because disposing a BinaryWriter closes the
         ' stream that later data still goes to.
@@ -894,12 +896,12 @@ Public Class BlastPlanViewItem
 
     Private Sub CadViewItemPropertySettings()
         ' Block model
-        Dim blockModelIdSetting As New PropertySettings(NameOf(BlockModelId))
+        Dim blockModelIdSetting As New PropertySettings("BlockModelId")
         blockModelIdSetting.Category = My.Resources.UI_Strings.str_Block_Model
         blockModelIdSetting.Visible = False
         _propertySettingsList.Add(blockModelIdSetting)
 
-        Dim drawingNumberSetting As New PropertySettings(NameOf(DrawingNumber))
+        Dim drawingNumberSetting As New PropertySettings("DrawingNumber")
         drawingNumberSetting.Category = My.Resources.UI_Strings.str_Block_Model
         drawingNumberSetting.Visible = False
         _propertySettingsList.Add(drawingNumberSetting)
@@ -909,24 +911,24 @@ Public Class BlastPlanViewItem
         legendVisibleSetting.Visible = False
         _propertySettingsList.Add(legendVisibleSetting)
 
-        Dim hiddenProjectionPointSetting As New PropertySettings(NameOf(ProjectionPoint))
+        Dim hiddenProjectionPointSetting As New PropertySettings("ProjectionPoint")
         hiddenProjectionPointSetting.Category = My.Resources.UI_Strings.str_Block_Model
         hiddenProjectionPointSetting.Visible = False
         _propertySettingsList.Add(hiddenProjectionPointSetting)
 
-        Dim blockModelSliceSetting As New PropertySettings(NameOf(BlockModelSlice))
+        Dim blockModelSliceSetting As New PropertySettings("BlockModelSlice")
         blockModelSliceSetting.DisplayName = My.Resources.UI_Strings.str_Show_Block_Model_Slice
         blockModelSliceSetting.Description = ""
         blockModelSliceSetting.Category = My.Resources.UI_Strings.str_Block_Model
         _propertySettingsList.Add(blockModelSliceSetting)
 
-        Dim scaleSetting As New PropertySettings(NameOf(DrawingScale))
+        Dim scaleSetting As New PropertySettings("DrawingScale")
         scaleSetting.DisplayName = My.Resources.UI_Strings.str_Drawing_Scale1
         scaleSetting.Description = ""
         scaleSetting.Category = My.Resources.UI_Strings.str_Viewport1
         _propertySettingsList.Add(scaleSetting)
 
-        Dim showScaleRatioSetting As New PropertySettings(NameOf(CadViewItem.ShowScale))
+        Dim showScaleRatioSetting As New PropertySettings("ShowScale")
         showScaleRatioSetting.DisplayName = My.Resources.UI_Strings.str_Show_Scale_Ratio
         showScaleRatioSetting.Description = ""
         showScaleRatioSetting.Category = My.Resources.UI_Strings.str_Viewport1
@@ -937,7 +939,7 @@ Public Class BlastPlanViewItem
         legendSetting.Category = My.Resources.UI_Strings.str_Block_Model
         _propertySettingsList.Add(legendSetting)
 
-        Dim projectionPointSetting As New PropertySettings(NameOf(ProjectionPoint))
+        Dim projectionPointSetting As New PropertySettings("ProjectionPoint")
         projectionPointSetting.DisplayName = My.Resources.UI_Strings.str_Center
         projectionPointSetting.Description = My.Resources.UI_Strings.str_Change_the_center_coordinate_of_the
         projectionPointSetting.Category = My.Resources.UI_Strings.str_Viewport1
@@ -949,23 +951,23 @@ Public Class BlastPlanViewItem
         blockModelDisplaySetting.Category = My.Resources.UI_Strings.str_Block_Model
         _propertySettingsList.Add(blockModelDisplaySetting)
 
-        Dim showBlockModelSetting As New PropertySettings(NameOf(ShowBlockModel))
+        Dim showBlockModelSetting As New PropertySettings("ShowBlockModel")
         showBlockModelSetting.DisplayName = My.Resources.UI_Strings.str_Block_Model_Field
         _propertySettingsList.Add(showBlockModelSetting)
 
-        Dim blockModelFaceOpacitySetting As New PropertySettings(NameOf(CadViewItem.BlockModelFaceOpacity))
+        Dim blockModelFaceOpacitySetting As New PropertySettings("BlockModelFaceOpacity")
         blockModelFaceOpacitySetting.DisplayName = My.Resources.UI_Strings.str_Fill_Opacity
         _propertySettingsList.Add(blockModelFaceOpacitySetting)
 
-        Dim blockModelInsetDistanceSetting As New PropertySettings(NameOf(CadViewItem.BlockModelInsetDistance))
+        Dim blockModelInsetDistanceSetting As New PropertySettings("BlockModelInsetDistance")
         blockModelInsetDistanceSetting.DisplayName = My.Resources.UI_Strings.str_Inset
         _propertySettingsList.Add(blockModelInsetDistanceSetting)
 
-        Dim blockModelEdgeInsetAbsoluteSetting As New PropertySettings(NameOf(CadViewItem.BlockModelEdgeInsetAbsolute))
+        Dim blockModelEdgeInsetAbsoluteSetting As New PropertySettings("BlockModelEdgeInsetAbsolute")
         blockModelEdgeInsetAbsoluteSetting.DisplayName = My.Resources.UI_Strings.str_Inset_is_Absolute
         _propertySettingsList.Add(blockModelEdgeInsetAbsoluteSetting)
 
-        Dim blockModelLineOpacitySetting As New PropertySettings(NameOf(CadViewItem.BlockModelEdgeOpacity))
+        Dim blockModelLineOpacitySetting As New PropertySettings("BlockModelEdgeOpacity")
         blockModelLineOpacitySetting.DisplayName = My.Resources.UI_Strings.str_Line_Opacity
         _propertySettingsList.Add(blockModelLineOpacitySetting)
 
@@ -973,7 +975,7 @@ Public Class BlastPlanViewItem
         showTextSetting.DisplayName = My.Resources.UI_Strings.str_Show_Values
         _propertySettingsList.Add(showTextSetting)
 
-        Dim textFontSetting As New PropertySettings(NameOf(TextFont))
+        Dim textFontSetting As New PropertySettings("TextFont")
         textFontSetting.DisplayName = My.Resources.UI_Strings.str_Font
         textFontSetting.Category = My.Resources.UI_Strings.str_General
         _propertySettingsList.Add(textFontSetting)
@@ -1015,14 +1017,14 @@ Public Class BlastPlanViewItem
     End Sub
 
     Private Sub BorderReportItemPropertySettings()
-        Dim itemLocationSetting As New PropertySettings(NameOf(ItemLocation))
+        Dim itemLocationSetting As New PropertySettings("ItemLocation")
         itemLocationSetting.DisplayName = My.Resources.UI_Strings.str_Location
         itemLocationSetting.Description = My.Resources.UI_Strings.str_The_location_of_the_top_left_corner_of
         itemLocationSetting.Category = My.Resources.UI_Strings.str_General
         ' Visibility is taken from LockedLocation when the list is built.
         itemLocationSetting.Visible = Not LockedLocation
         _propertySettingsList.Add(itemLocationSetting)
-        Dim itemSizeSetting As New PropertySettings(NameOf(ItemSize))
+        Dim itemSizeSetting As New PropertySettings("ItemSize")
         itemSizeSetting.DisplayName = My.Resources.UI_Strings.str_Size
         itemSizeSetting.Description = My.Resources.UI_Strings.str_The_width_and_height_of_the_report_item
         itemSizeSetting.Category = My.Resources.UI_Strings.str_General
@@ -1055,7 +1057,7 @@ Public Class BlastPlanViewItem
         elevationSetting.Category = My.Resources.UI_Strings.str_Viewport1
         _propertySettingsList.Add(elevationSetting)
 
-        Dim itemNamePropertySetting As New PropertySettings(NameOf(BlastName))
+        Dim itemNamePropertySetting As New PropertySettings("BlastName")
         itemNamePropertySetting.DisplayName = My.Resources.UI_Strings.str_Item_Name
         itemNamePropertySetting.Description = My.Resources.UI_Strings.str_The_type_of_item_currently_selected
         itemNamePropertySetting.Category = My.Resources.UI_Strings.str_Name4

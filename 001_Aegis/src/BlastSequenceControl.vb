@@ -99,7 +99,7 @@ Partial Public Class BlastSequenceControl
             Me._2dRings.Clear()
 
             For Each rs As RingSet In _scenario.RingSets
-                Dim rsNode As New BlastRingSetRow(rs.ID, UUImages.USImages16.ring_collection_open_16x16, True)
+                Dim rsNode As New BlastRingSetRow(rs.ID, My.Resources.ring_collection_open_16x16, True)
                 rsNode.Tag = rs
                 ' The tree is rebuilt, so only the selected ring set and ring come back expanded.
                 If rs Is _selectedRingSet Then rsNode.Expanded = True
@@ -115,7 +115,7 @@ Partial Public Class BlastSequenceControl
                         rr.BlastId = m_sequencingAndTimingModule.blastId
                         _2dRings.Add(rr)
 
-                        Dim rNode As New BlastRingRow(r.Id, UUImages.USImages16.ring_16x16, rr, True)
+                        Dim rNode As New BlastRingRow(r.Id, My.Resources.ring_16x16, rr, True)
                         rsNode.Nodes.Add(rNode)
                         rNode.Tag = re
                         _2dRings.Add(rr)
@@ -713,6 +713,16 @@ Partial Public Class BlastSequenceControl
 
         Public ReadOnly Property Slot As Slot
 
+        ''' <summary>The slot's row: its name, then one cell per deck showing the deck's sequences in the control's blast.</summary>
+        Public Sub New(slot As Slot, control As BlastSequenceControl)
+            Me.Slot = slot
+            Cells.Add(New Cell(slot.Id))
+            For Each deck In slot.Decks
+                Cells.Add(New Cell() With {.Tag = deck})
+            Next
+            If control?.m_sequencingAndTimingModule IsNot Nothing Then updateValues(control.m_sequencingAndTimingModule.blastId)
+        End Sub
+
         Public Sub updateValues(blastId As Integer)
             Dim numDecks As Integer = Slot.Decks.Count
 
@@ -745,6 +755,11 @@ Partial Public Class BlastSequenceControl
         'I want this class for the sole purpose of using Type objects in the code to make things clear.
         Private m_hole As Hole
 
+        Public Sub New(hole As Hole, control As BlastSequenceControl)
+            MyBase.New(hole, control)
+            m_hole = hole
+        End Sub
+
     End Class
 
     Partial Public Class BlastHoleRow : Inherits AbstractBlastControl.BlastBaseNode
@@ -756,6 +771,13 @@ Partial Public Class BlastSequenceControl
                 Return m_hole
             End Get
         End Property
+
+        ''' <summary>The hole's row: its name, then one cell per charge showing the charge's sequence in the control's blast.</summary>
+        Public Sub New(hole As Hole, control As BlastSequenceControl)
+            m_hole = hole
+            Cells.Add(New Cell(hole.Id))
+            If control?.m_sequencingAndTimingModule IsNot Nothing Then updateValues(control.m_sequencingAndTimingModule.blastId)
+        End Sub
 
         ''' <summary>
         ''' Only the hole-name cell is recoloured, so the sequence numbers in the charge cells keep

@@ -4,6 +4,16 @@ Imports calmeZo.Aegis.Base
 Public Class BlastSummaryTableItem
     Inherits CustomTableWithTotalsItem
 
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
 
 #Region "Properties"
     ''' <summary>

@@ -490,6 +490,14 @@ Partial Public Class BlastTimingControl
 			End Get
 		End Property
 
+		''' <summary>A charge's row: the label (its hole's name on the hole's first charge), then its timing bar.</summary>
+		Public Sub New(id As String, charge As Charge, control As BlastTimingControl)
+			_rowCharge = charge
+			Tag = charge
+			Cells.Add(New Cell(id))
+			Cells.Add(New TimingCell())
+		End Sub
+
 		Public Sub SetImage(img As Image)
 			Me.Cells.Item(1).Images.Image = img
 		End Sub
@@ -567,6 +575,14 @@ Partial Public Class BlastTimingControl
 				Return _rowSlotDeck
 			End Get
 		End Property
+
+		''' <summary>A slot deck's row: the slot's name, then the timing bars of the deck's charges.</summary>
+		Public Sub New(slotId As String, deck As SlotDeck, control As BlastTimingControl)
+			_rowSlotDeck = deck
+			Tag = deck
+			Cells.Add(New Cell(slotId))
+			Cells.Add(New TimingCell())
+		End Sub
 
 		Public Class TimingCell
 			Inherits Cell

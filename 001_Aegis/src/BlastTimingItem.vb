@@ -83,6 +83,27 @@ Partial Public Class BlastTimingItem
     Private _context As IReportItem.ItemContext
 #End Region
 
+#Region "Constructors"
+    Public Sub New()
+        Me.New(0)
+    End Sub
+
+    ''' <summary>The item for a ring set (1), a blast (2) or no context (any other value).</summary>
+    Public Sub New(item As Integer)
+        MyBase.New()
+        _context = If(item = 1, IReportItem.ItemContext.RingSet, If(item = 2, IReportItem.ItemContext.Blast, IReportItem.ItemContext.None))
+        _rings = New List(Of HoleTiming())()
+        _ringNameHeaders = New List(Of String)()
+        _ringEntities = New List(Of RingEntity)()
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As Stream)
+        Me.New(0)
+        ReadFromStream(inputStream)
+    End Sub
+#End Region
+
 #Region "Properties"
     Public Overrides ReadOnly Property Context As IReportItem.ItemContext
         Get
@@ -1143,7 +1164,7 @@ Partial Public Class BlastTimingItem
                 Dim lastIndexBeforeSlot As Integer = holeTimings.Count - 1 - ring.Ring.Slot.Index
                 ' The leading block is copied only when holeTimings.isValid accepts the index;
                 ' otherwise the slot holes open the row.
-                If holeTimings.isValid(New Integer() {lastIndexBeforeSlot}) Then
+                If lastIndexBeforeSlot >= 0 AndAlso lastIndexBeforeSlot < holeTimings.Count Then
                     For index As Integer = 0 To lastIndexBeforeSlot
                         timingsWithSlot.Add(holeTimings(index))
                     Next
@@ -1155,7 +1176,7 @@ Partial Public Class BlastTimingItem
                 Next
                 Dim firstIndexAfterSlot As Integer = holeTimings.Count - ring.Ring.Slot.Index
                 Dim lastIndex As Integer = holeTimings.Count - 1
-                If holeTimings.isValidIndexRange(firstIndexAfterSlot, lastIndex) Then
+                If firstIndexAfterSlot >= 0 AndAlso firstIndexAfterSlot <= lastIndex AndAlso lastIndex < holeTimings.Count Then
                     For index As Integer = firstIndexAfterSlot To lastIndex
                         timingsWithSlot.Add(holeTimings(index))
                     Next
@@ -1181,12 +1202,28 @@ Partial Public Class BlastTimingItem
         Return 0.0
     End Function
 
+    ''' <summary>The hole whose priming point has the lowest delay; Nothing when no priming point has a delay.</summary>
+    Private Shared Function GetHoleWithLowestDelay(holes As List(Of Hole)) As Hole
+        Dim lowest As Hole = Nothing
+        Dim lowestDelay As Double = Double.PositiveInfinity
+        For Each h In holes
+            If h Is Nothing Then Continue For
+            For Each p In h.GetPrimingPoints()
+                If Not Double.IsNaN(p.Delay) AndAlso p.Delay < lowestDelay Then
+                    lowestDelay = p.Delay
+                    lowest = h
+                End If
+            Next
+        Next
+        Return lowest
+    End Function
+
     Private Function getHoleLayout(holeTimings As HoleTiming()) As HoleLayout
         If _centerHole = Enumerations.CenterHolesOn.ReferenceLine Then
             Return getHoleLayoutFromReferencePoint(holeTimings)
         End If
         Dim holes As List(Of Hole) = holeTimings.Select(Function(rl) rl.Hole).ToList()
-        Dim lowestDelayHole As Hole = HoleListExtension.GetHoleWithLowestDelay(holes)
+        Dim lowestDelayHole As Hole = GetHoleWithLowestDelay(holes)
         ' When no hole in the ring has a delay, the split falls back to the reference line.
         If lowestDelayHole Is Nothing Then
             Return getHoleLayoutFromReferencePoint(holeTimings)
@@ -1775,14 +1812,14 @@ Partial Public Class BlastTimingItem
                 ' Under AllHolesPartOfABlast, holes outside the blast are skipped entirely and
                 ' their place stays empty.
                 If Context = IReportItem.ItemContext.RingSet AndAlso DisplayHoles = HoleDisplayOptions.AllHolesPartOfABlast AndAlso Not HoleExtensions.isInBlast(timing.Hole) Then Continue For
-                If Context = IReportItem.ItemContext.Blast AndAlso _blast IsNot Nothing AndAlso DisplayHoles = HoleDisplayOptions.AllHolesPartOfABlast AndAlso Not HoleExtensions.isInBlast(timing.Hole, _blast.Index, True) Then Continue For
+                If Context = IReportItem.ItemContext.Blast AndAlso _blast IsNot Nothing AndAlso DisplayHoles = HoleDisplayOptions.AllHolesPartOfABlast AndAlso Not timing.Hole.isInBlast(_blast.Index, True) Then Continue For
                 ' Unblasted holes become a dot only under AllHoles. Void holes never take this
                 ' path and fall through to drawVoidHole.
                 If Not HoleExtensions.isInBlast(timing.Hole) AndAlso DisplayHoles = HoleDisplayOptions.AllHoles AndAlso Not timing.IsVoid Then
                     drawUnblastedHole(g, holeIndex, ringIndex, offset, 5)
                     Continue For
                 End If
-                If Context = IReportItem.ItemContext.Blast AndAlso _blast IsNot Nothing AndAlso Not HoleExtensions.isInBlast(timing.Hole, _blast.Index, True) AndAlso DisplayHoles = HoleDisplayOptions.AllHoles AndAlso Not timing.IsVoid Then
+                If Context = IReportItem.ItemContext.Blast AndAlso _blast IsNot Nothing AndAlso Not timing.Hole.isInBlast(_blast.Index, True) AndAlso DisplayHoles = HoleDisplayOptions.AllHoles AndAlso Not timing.IsVoid Then
                     drawUnblastedHole(g, holeIndex, ringIndex, offset, 5)
                     Continue For
                 End If
@@ -1949,6 +1986,25 @@ Partial Public Class BlastTimingItem
         Public Property IsSlot As Boolean
 
         Public Property IsVoid As Boolean
+
+        ''' <summary>A hole with no charges: drawn as a void hole, with no timing text.</summary>
+        Public Sub New(ring As RingEntity, hole As Hole, isSlot As Boolean)
+            Me.Ring = ring
+            Me.Hole = hole
+            Me.IsSlot = isSlot
+            Me.HoleID = If(hole Is Nothing, String.Empty, hole.Id)
+            Me.IsVoid = True
+        End Sub
+
+        Public Sub New(numberOfDetonators As String, holeId As String, delay As String, delayNumber As String, ring As RingEntity, hole As Hole, isSlot As Boolean)
+            Me.NumberOfDetonators = numberOfDetonators
+            Me.HoleID = holeId
+            Me.Delay = delay
+            Me.DelayNumber = delayNumber
+            Me.Ring = ring
+            Me.Hole = hole
+            Me.IsSlot = isSlot
+        End Sub
     End Class
 
     Partial Private Class HoleLayout
@@ -1958,6 +2014,11 @@ Partial Public Class BlastTimingItem
         Public Property LeftCount As Integer
 
         Public Property RightCount As Integer
+
+        Public Sub New(leftCount As Integer, rightCount As Integer)
+            Me.LeftCount = leftCount
+            Me.RightCount = rightCount
+        End Sub
     End Class
 #End Region
 

@@ -193,21 +193,21 @@ Public Class BlastTimingItemDP
     ''' Gets or sets the sort order.
     ''' </summary>
     ''' <remarks>Either ascending or descending. Order always start at 1.</remarks>
-    <JsonConverter(GetType(EnumerationJsonConverter))>
+    <JsonConverter(GetType(StringEnumConverter))>
     Public Property SortOrder As calmeZo.Aegis.Base.Enumerations.SortOrder
 
     ''' <summary>
     ''' Gets or sets the sort rings by.
     ''' </summary>
     ''' <remarks>Either by ring index or seq no. It makes more sense t sort by design.</remarks>
-    <JsonConverter(GetType(EnumerationJsonConverter))>
+    <JsonConverter(GetType(StringEnumConverter))>
     Public Property SortRings As calmeZo.Aegis.Base.Enumerations.SortRingsBy
 
     ''' <summary>
     ''' Gets or sets the display and calculation basis for the hole.
     ''' </summary>
     ''' <remarks>The default option is to display the hole center.</remarks>
-    <JsonConverter(GetType(EnumerationJsonConverter))>
+    <JsonConverter(GetType(StringEnumConverter))>
     Public Property CenterHole As calmeZo.Aegis.Base.Enumerations.CenterHolesOn
 
     ''' <summary>

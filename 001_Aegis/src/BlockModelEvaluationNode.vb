@@ -128,7 +128,7 @@ Public Class BlockModelEvaluationNode
         Get
             ' Properties is the only action offered from this node.
             Return New List(Of ISupportsActions.Action) From {
-                New ISupportsActions.Action(PROPERTIES_COMMAND, PROPERTIES_COMMAND, False, My.Resources.GlobalResources.info_16x16, True, False)}
+                New ISupportsActions.Action(PROPERTIES_COMMAND, PROPERTIES_COMMAND, False, My.Resources.info_16x16, True, False)}
         End Get
     End Property
 End Class

@@ -11,12 +11,25 @@ Public Class BlockModelEvaluationTree
 
         Public ReadOnly Property AssociatedFeature As UUBase.Common.Core.Interfaces.ICoreEntity
 
+        ''' <summary>The evaluated feature under its ID, marked with its evaluation colour.</summary>
+        Public Sub New(feature As UUBase.Common.Core.Interfaces.ICoreEntity, color As Color)
+            AssociatedFeature = feature
+            Me.Image = UU_GRES.GRES.UniversalCad.Legend.Legend.GetLegendBitmap(DevComponents.DotNetBar.eSymbolSet.Mathematical8ClosedFill, color, Color.Black, 16, 16)
+            Me.Text = If(feature Is Nothing, String.Empty, feature.ID)
+        End Sub
+
     End Class
 
     Partial Private Class MeshResultsNode
         Inherits Node
 
         Public ReadOnly Property AssociatedMeshResults As MeshResults
+
+        ''' <summary>The results of one mesh, under the mesh's name.</summary>
+        Public Sub New(meshResults As MeshResults)
+            AssociatedMeshResults = meshResults
+            Me.Text = If(meshResults Is Nothing OrElse meshResults.VolumeMesh Is Nothing, String.Empty, meshResults.VolumeMesh.Name)
+        End Sub
 
     End Class
 #End Region

@@ -95,11 +95,11 @@ Partial Public Class BreakControl
         ' The labels run from mean minus two standard deviations up to mean plus two.
         ' SelectedBreakModelVariationIndex selects by position in this list, so index 2 is the
         ' mean and the order must stay as it is.
-        cbo_strength_values.Initialize({Lang.MeanMinusTwoStandardDeviations,
-                                        Lang.MeanMinusOneStandardDeviation,
+        cbo_strength_values.Initialize({My.Resources.UI_Strings.MeanMinusTwoStandardDeviations,
+                                        My.Resources.UI_Strings.MeanMinusOneStandardDeviation,
                                         My.Resources.UI_Strings.str_Mean,
-                                        Lang.MeanPlusOneStandardDeviation,
-                                        Lang.MeanPlusTwoStandardDeviations},
+                                        My.Resources.UI_Strings.MeanPlusOneStandardDeviation,
+                                        My.Resources.UI_Strings.MeanPlusTwoStandardDeviations},
                                        Controller.SelectedBreakModelVariationIndex,
                                        DisplayBaseUnits)
         AddHandler cbo_strength_values.SelectedFitValueChanged, AddressOf cbo_break_values_SelectedFitValueChanged

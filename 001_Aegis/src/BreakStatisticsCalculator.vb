@@ -722,6 +722,13 @@ Partial Public Class BreakStatisticsCalculator
         Private _lower As Double
         Private _bin_data As List(Of Double)
 
+        ''' <summary>The bin from lower to lower + width, empty.</summary>
+        Public Sub New(ByVal lower As Double, ByVal width As Double)
+            Me._lower = lower
+            Me._upper = lower + width
+            Me._bin_data = New List(Of Double)
+        End Sub
+
         Public Property Upper() As Double
             Get
                 Return Me._upper
@@ -781,6 +788,12 @@ Partial Public Class BreakStatisticsCalculator
         Inherits GridRow
 
         Private _last_annotated_data_point As AnnotatedDataValue
+
+        ''' <summary>A row holding the value, its comment and its time (cells 0, 1 and 2).</summary>
+        Public Sub New(ByVal dataValue As AnnotatedDataValue)
+            MyBase.New(dataValue.Value, dataValue.Comment, dataValue.TimeString)
+            Me._last_annotated_data_point = dataValue
+        End Sub
 
         ''' <summary>
         ''' Gets or sets the data point in the form of an AnnotatedDataValue.

@@ -466,6 +466,16 @@ Partial Public Class CircleOverlapFigure
         Private _diameter As Integer
         Private _markerSize As Integer
 
+        ''' <summary>A circle of the given diameter whose bounding square starts at (x, y), with a centre marker.</summary>
+        Public Sub New(brush As Brush, pen As Pen, x As Integer, y As Integer, diameter As Integer, markerSize As Integer)
+            _brush = brush
+            _pen = pen
+            _x = x
+            _y = y
+            _diameter = diameter
+            _markerSize = markerSize
+        End Sub
+
         Public ReadOnly Property center As PointF
             Get
                 ' Integer halves are used, so an odd diameter such as 51 puts the centre 25 pixels

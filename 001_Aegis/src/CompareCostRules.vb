@@ -35,8 +35,8 @@ Public Class CompareCostRules
         If a Is Nothing OrElse b Is Nothing OrElse String.IsNullOrEmpty(a.Name) OrElse String.IsNullOrEmpty(b.Name) Then Return False
 
 
-        Dim nameLine1PositionA As Integer = a.Name.IndexOf(Global.Resources.R.CostRule_Description_Separate_NameAndDescriptions)
-        Dim nameLine1PositionB As Integer = b.Name.IndexOf(Global.Resources.R.CostRule_Description_Separate_NameAndDescriptions)
+        Dim nameLine1PositionA As Integer = a.Name.IndexOf(My.Resources.CostRule_Description_Separate_NameAndDescriptions)
+        Dim nameLine1PositionB As Integer = b.Name.IndexOf(My.Resources.CostRule_Description_Separate_NameAndDescriptions)
 
         If nameLine1PositionA >= 0 OrElse nameLine1PositionB >= 0 Then
             ' If only one name has the separator, the rules differ.
@@ -99,8 +99,8 @@ Public Class CompareCostRules
     Private Function CompareCostRulesOfDetonatorMagLift(a As CostRule, b As CostRule) As Boolean
         If a Is Nothing OrElse b Is Nothing OrElse String.IsNullOrEmpty(a.Name) Then Return False
         If String.IsNullOrEmpty(b.Name) Then Return False
-        Dim nameLine1PositionA As Integer = a.Name.IndexOf(Global.Resources.R.CostRule_Description_Separate_NameAndDescriptions)
-        Dim nameLine1PositionB As Integer = b.Name.IndexOf(Global.Resources.R.CostRule_Description_Separate_NameAndDescriptions)
+        Dim nameLine1PositionA As Integer = a.Name.IndexOf(My.Resources.CostRule_Description_Separate_NameAndDescriptions)
+        Dim nameLine1PositionB As Integer = b.Name.IndexOf(My.Resources.CostRule_Description_Separate_NameAndDescriptions)
         If nameLine1PositionA < 0 AndAlso nameLine1PositionB < 0 Then Return String.Equals(a.Name, b.Name)
         If nameLine1PositionA < 0 OrElse nameLine1PositionB < 0 Then Return False
         Dim nameLine1A As String = a.Name.Substring(0, nameLine1PositionA).Trim

@@ -2,7 +2,6 @@ Imports System.ComponentModel
 Imports DevComponents.AdvTree
 Imports ProjectTree
 Imports ProjectTree.NodeClass
-Imports ProjectTree.NodeClass.ISupportsActions
 
 ''' <summary>
 ''' A node pointing at a <see cref="AegisMesh"/> object that is read out of a file or database for comparison purposes.
@@ -141,11 +140,11 @@ Public Class ComparisonMeshNode
 			If _mesh IsNot Nothing Then
 				Select Case _mesh.Type
 					Case AegisMesh.MeshType.Contact
-						result = MeshTypeValues.Contact
+						result = MeshTypeValues.OreContacts
 					Case AegisMesh.MeshType.StopeOutline
-						result = MeshTypeValues.StopeOutline
+						result = MeshTypeValues.StopeOutlines
 					Case AegisMesh.MeshType.Void
-						result = MeshTypeValues.Void
+						result = MeshTypeValues.Voids
 					Case AegisMesh.MeshType.Unspecified
 						result = MeshTypeValues.Unspecified
 				End Select
@@ -155,11 +154,11 @@ Public Class ComparisonMeshNode
 		Set(value As MeshTypeValues)
 			Dim type As AegisMesh.MeshType = AegisMesh.MeshType.Unspecified
 			Select Case value
-				Case MeshTypeValues.Contact
+				Case MeshTypeValues.OreContacts
 					type = AegisMesh.MeshType.Contact
-				Case MeshTypeValues.StopeOutline
+				Case MeshTypeValues.StopeOutlines
 					type = AegisMesh.MeshType.StopeOutline
-				Case MeshTypeValues.Void
+				Case MeshTypeValues.Voids
 					type = AegisMesh.MeshType.Void
 				Case MeshTypeValues.Unspecified
 					type = AegisMesh.MeshType.Unspecified
@@ -174,17 +173,17 @@ Public Class ComparisonMeshNode
 
 	Public Overrides ReadOnly Property Status As StatusTypes
 		Get
-			Return StatusTypes.None
+			Return StatusTypes.NoStatus
 		End Get
 	End Property
 
-	Public ReadOnly Property Actions As IEnumerable(Of Action) Implements ISupportsActions.Actions
+	Public ReadOnly Property Actions As IEnumerable(Of ISupportsActions.Action) Implements ISupportsActions.Actions
 		Get
 			String.IsNullOrEmpty(Mesh.GroupName)
 			' The action is still listed but disabled when there is no project, no global
 			' settings, or read-only mode is on.
 			Dim isEnabled As Boolean = _project?.GlobalSettings IsNot Nothing AndAlso Not _project.GlobalSettings.ReadOnlyMode
-			Return New Action() {New Action(ADD_TO_DRAWING_COMMAND, ADD_TO_DRAWING_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, isEnabled), isEnabled, True) With {.GroupName = ""}}
+			Return New ISupportsActions.Action() {New ISupportsActions.Action(ADD_TO_DRAWING_COMMAND, ADD_TO_DRAWING_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, isEnabled), isEnabled, True) With {.GroupName = ""}}
 		End Get
 	End Property
 

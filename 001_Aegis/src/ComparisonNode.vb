@@ -95,7 +95,7 @@ Public Class ComparisonNode
             Exit Sub
         End If
 
-        If String.Equals(e.PropertyName, Strings.ID) Then
+        If String.Equals(e.PropertyName, NameOf(Comparison.ID)) Then
             Update()
         End If
 

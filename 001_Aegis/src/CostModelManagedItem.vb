@@ -51,7 +51,7 @@ Public Class CostModelManagedItem
                         CostModelItem.Name = Path.GetFileNameWithoutExtension(_filename)
                     End If
                 End If
-                OnPropertyChanged(Constants.PI_FILENAME)
+                OnPropertyChanged(PI_FILENAME)
             End If
         End Set
     End Property
@@ -108,15 +108,15 @@ Public Class CostModelManagedItem
     ''' Any change to the model or its rules only re-raises NeedsSave, so bound views re-read it.
     ''' </summary>
     Public Sub CostModelCollectionChangedHandler(sender As Object, e As System.Collections.Specialized.NotifyCollectionChangedEventArgs)
-        OnPropertyChanged(Constants.PI_NEEDS_SAVING)
+        OnPropertyChanged(PI_NEEDS_SAVING)
     End Sub
 
     Public Sub CostModelItemPropertyChangedHandler(sender As Object, e As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of CostRule).ElementPropertyChangedEventArgs)
-        OnPropertyChanged(Constants.PI_NEEDS_SAVING)
+        OnPropertyChanged(PI_NEEDS_SAVING)
     End Sub
 
     Public Sub CostModelPropertyChangedHandler(sender As Object, e As PropertyChangedEventArgs)
-        OnPropertyChanged(Constants.PI_NEEDS_SAVING)
+        OnPropertyChanged(PI_NEEDS_SAVING)
     End Sub
 
     Public Sub SetupGrid()
@@ -157,7 +157,7 @@ Public Class CostModelManagedItem
             _originalCostModel = _currentCostModel.Clone()
             ' Raised only after the snapshot is replaced, so listeners reading NeedsSave see
             ' False.
-            OnPropertyChanged(Constants.PI_NEEDS_SAVING)
+            OnPropertyChanged(PI_NEEDS_SAVING)
             If Supergrid IsNot Nothing AndAlso Supergrid.SuperGridControl1 IsNot Nothing Then
                 Supergrid.SuperGridControl1.PrimaryGrid.ClearDirtyRowMarkers()
             End If
@@ -168,7 +168,7 @@ Public Class CostModelManagedItem
         If Not Equals(_currentCostModel, _originalCostModel) Then
             ' revert the item's Cost Model with the original Cost Model used
             _currentCostModel = _originalCostModel.Clone()
-            OnPropertyChanged(Constants.PI_NEEDS_SAVING)
+            OnPropertyChanged(PI_NEEDS_SAVING)
             Supergrid.SuperGridControl1.PrimaryGrid.ClearDirtyRowMarkers()
         End If
     End Sub

@@ -130,7 +130,7 @@ Partial Public Class CostModelManager
         ' in keeps its own.
         If costModelObj Is Nothing Then
             item.CostModelItem.CurrencySymbol =
-                DictionaryHelpers.RetrieveValueFromDictionary(Of String)(_global.StringMap, ajzp, StringResources.CostModelManager)
+                DictionaryHelpers.RetrieveValueFromDictionary(Of String)(_global.StringMap, ajzp, GlobalSettings.CurrencyCharacterStatic)
         End If
 
 

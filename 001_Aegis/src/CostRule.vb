@@ -261,8 +261,21 @@ Partial Public Class CostRule
     End Property
     Private _ProjectMetricUnits As Boolean = False
 
+    ''' <summary>The number in the second line of a costing name (the diameter in a charge's name).</summary>
+    Public Const DiameterPattern As String = "\d+(\.\d+)?"
+    ''' <summary>The number in the second line of a costing name (the leg length in a detonator's name).</summary>
+    Public Const LengthPattern As String = "\d+(\.\d+)?"
+
+    Public Sub New()
+    End Sub
+
+    ''' <summary>Reads a rule written by Write.</summary>
+    Public Sub New(ByVal inputStream As System.IO.Stream)
+        Read(inputStream)
+    End Sub
+
     Private Const CURRENT_FILE_VERSION As Integer = 1
-    Public Sub Read(ByVal inputStream As System.IO.Stream)
+    Public Sub Read(ByVal inputStream As System.IO.Stream) Implements UUBase.Common.Core.Interfaces.IStreamable.Read
         Dim reader As New BinaryReader(inputStream)
         Dim version_id As Integer = reader.ReadInt32
         VersionHelpers.CheckVersion(CURRENT_FILE_VERSION, version_id, Me.GetType().Name)
@@ -366,7 +379,7 @@ Partial Public Class CostRule
         Dim rounder As New Rounding(Rounding.RoundingOptions.Up, 0.01)
         If Not baseUnits Then leg_length = rounder.Round(len_convert.ConvertFromBase(leg_length))
 
-        Dim priming_detonator As Common.Core.Detonator = primingPoint.Detonator
+        Dim priming_detonator As UUBase.Common.Core.Detonator = primingPoint.Detonator
         ' A NaN leg length gives the not-found text instead of a measurement.
         If Double.IsNaN(leg_length) Then Return String.Format(My.Resources.UI_Strings.str_Not_Found, priming_detonator.Name)
 

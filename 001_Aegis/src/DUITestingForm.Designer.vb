@@ -83,7 +83,7 @@ Partial Class DUITestingForm
         '
         Me.DoubleUnitInput33.BackColor = System.Drawing.Color.Transparent
         Me.DoubleUnitInput33.BaseValue = 2.0R
-        Me.DoubleUnitInput33.DisplayState = CalteNor.IDisplayErrorHighlight.State.OutofRange
+        Me.DoubleUnitInput33.DisplayState = CalteNor.IDisplayErrorHighlight.State.Errors
         Me.DoubleUnitInput33.DisplayValue = 2.0R
         Me.DoubleUnitInput33.InitialValue = 2.0R
         Me.DoubleUnitInput33.IsInputReadOnly = False
@@ -223,7 +223,7 @@ Partial Class DUITestingForm
         '
         Me.DoubleUnitInput37.BackColor = System.Drawing.Color.Transparent
         Me.DoubleUnitInput37.BaseValue = 2.0R
-        Me.DoubleUnitInput37.DisplayState = CalteNor.IDisplayErrorHighlight.State.Empty
+        Me.DoubleUnitInput37.DisplayState = CalteNor.IDisplayErrorHighlight.State.Warnings
         Me.DoubleUnitInput37.DisplayValue = 2.0R
         Me.DoubleUnitInput37.InitialValue = 2.0R
         Me.DoubleUnitInput37.IsInputReadOnly = False
@@ -252,7 +252,7 @@ Partial Class DUITestingForm
         '
         Me.DoubleUnitInput38.BackColor = System.Drawing.Color.Transparent
         Me.DoubleUnitInput38.BaseValue = 2.0R
-        Me.DoubleUnitInput38.DisplayState = CalteNor.IDisplayErrorHighlight.State.IncorrectFormat
+        Me.DoubleUnitInput38.DisplayState = CalteNor.IDisplayErrorHighlight.State.Errors
         Me.DoubleUnitInput38.DisplayValue = 2.0R
         Me.DoubleUnitInput38.InitialValue = 2.0R
         Me.DoubleUnitInput38.IsInputReadOnly = False
@@ -281,7 +281,7 @@ Partial Class DUITestingForm
         '
         Me.DoubleUnitInput39.BackColor = System.Drawing.Color.Transparent
         Me.DoubleUnitInput39.BaseValue = 2.0R
-        Me.DoubleUnitInput39.DisplayState = CalteNor.IDisplayErrorHighlight.State.IncorrectFormat
+        Me.DoubleUnitInput39.DisplayState = CalteNor.IDisplayErrorHighlight.State.Errors
         Me.DoubleUnitInput39.DisplayValue = 2.0R
         Me.DoubleUnitInput39.InitialValue = 2.0R
         Me.DoubleUnitInput39.IsInputReadOnly = True
@@ -310,7 +310,7 @@ Partial Class DUITestingForm
         '
         Me.DoubleUnitInput310.BackColor = System.Drawing.Color.Transparent
         Me.DoubleUnitInput310.BaseValue = 2.0R
-        Me.DoubleUnitInput310.DisplayState = CalteNor.IDisplayErrorHighlight.State.Empty
+        Me.DoubleUnitInput310.DisplayState = CalteNor.IDisplayErrorHighlight.State.Warnings
         Me.DoubleUnitInput310.DisplayValue = 2.0R
         Me.DoubleUnitInput310.InitialValue = 2.0R
         Me.DoubleUnitInput310.IsInputReadOnly = True
@@ -339,7 +339,7 @@ Partial Class DUITestingForm
         '
         Me.DoubleUnitInput311.BackColor = System.Drawing.Color.Transparent
         Me.DoubleUnitInput311.BaseValue = 2.0R
-        Me.DoubleUnitInput311.DisplayState = CalteNor.IDisplayErrorHighlight.State.OutofRange
+        Me.DoubleUnitInput311.DisplayState = CalteNor.IDisplayErrorHighlight.State.Errors
         Me.DoubleUnitInput311.DisplayValue = 2.0R
         Me.DoubleUnitInput311.InitialValue = 2.0R
         Me.DoubleUnitInput311.IsInputReadOnly = True

@@ -192,7 +192,7 @@ Partial Public Class DebugForm
         Dim reader As New StringReader(fileName)
         ' The order here fixes the indexes read below: 0 is the ring segment, 1 and 2 are the
         ' charge top and bottom depths, and 3 is the hole diameter.
-        reader.PerStringAttributes = {My.Resources.str_RingSetSuffix, My.Resources.str_RingSetLayer, My.Resources.str_Depth, My.Resources.str_HoleDiameter}
+        reader.PerStringAttributes = {My.Resources.str_RingSetSuffix, My.Resources.str_RingSetLayer, My.Resources.UI_Strings.str_Depth, My.Resources.str_HoleDiameter}
 
         reader.Read()
 
@@ -231,7 +231,7 @@ Partial Public Class DebugForm
         Next
 
         ' The drill is taken from the active ring set, so the active scenario must have one.
-        Dim r As New RingSet(My.Resources.str_RingSet, RingSet.SourceType.Imported, fileName, CType(Nothing, AegisPath), _global.ActiveProject.ActiveScenario.ActiveRingSet.Drill)
+        Dim r As New RingSet(My.Resources.UI_Strings.str_RingSet, RingSet.SourceType.Imported, fileName, CType(Nothing, AegisPath), _global.ActiveProject.ActiveScenario.ActiveRingSet.Drill)
 
         For Each segment In holes
             Dim newRing As New Ring(String.Format(My.Resources.str_Segment, segment.Key.ToString))
@@ -312,7 +312,7 @@ Partial Public Class DebugForm
 
             ' The merge choice is asked before the file dialog. Answering Yes skips polylines, so
             ' only polyface meshes are imported.
-            Dim result = MessageBox.Show(Me, My.Resources.str_DebugDxfDoMergeQuery, My.Resources.str_Aegis, MessageBoxButtons.YesNo)
+            Dim result = MessageBox.Show(Me, My.Resources.str_DebugDxfDoMergeQuery, My.Resources.UI_Strings.str_Aegis, MessageBoxButtons.YesNo)
             Dim doMerge As Boolean = result = DialogResult.Yes
 
             Dim tempResult = openFileDialog1.ShowDialog()

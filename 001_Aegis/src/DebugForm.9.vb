@@ -168,13 +168,13 @@ Partial Public Class DebugForm
         meshes.AddRange(New List(Of AegisMesh)(_global.ActiveProject.GetAllMeshesOfType(AegisMesh.MeshType.NotDirectlyReferenceable)))
 
         'Open a Mesh Properties form.
-        Dim propertiesForm As Form = New MeshPropertiesForm(_global, _global.ActiveProject.GetAllMeshes, myResources.SELECT_MESH)
+        Dim propertiesForm As Form = New MeshPropertiesForm(_global, _global.ActiveProject.GetAllMeshes, My.Resources.SELECT_MESH)
         propertiesForm.Show(Me)
 
     End Sub
     Private Sub BtnExportBlockModel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnExportBlockModel.Click
         If (_global.ActiveProject.BlockModel Is Nothing = False) Then
-            Dim filepath As String = Common.UserPrompts.SaveFileDialogPrompt(Nothing, myResources.DIALOG_SAVE_FILE_AS_TEXT, myResources.DIALOG_SAVE_FILE_AS_FILTER)
+            Dim filepath As String = Common.UserPrompts.SaveFileDialogPrompt(Nothing, My.Resources.DIALOG_SAVE_FILE_AS_TEXT, My.Resources.DIALOG_SAVE_FILE_AS_FILTER)
             ' An empty path writes nothing.
             If (String.IsNullOrEmpty(filepath) = False) Then
                 Dim blockModelWriter As New UU_IO.BlockModelWriter(filepath, _global.ActiveProject.BlockModel)

@@ -264,11 +264,11 @@ Public Class DetonatorLegLengthTable
         Dim binaryWriter As New IO.BinaryWriter(outputStream)
         'Store version number When our object Is saved.
         Dim version As Integer
-        ' Only release A951, A956 and A957 onwards can be written. Every other release throws,
+        ' Only release Aegis_2021_2, Aegis_2021_3 and Aegis_2022_1 onwards can be written. Every other release throws,
         ' so there is no fallback to version 1.
-        If saveAsReleaseVersion = calmeZo.Aegis.Base.Version.A956 OrElse saveAsReleaseVersion = calmeZo.Aegis.Base.Version.A951 Then
+        If saveAsReleaseVersion = calmeZo.Aegis.Base.Version.Aegis_2021_3 OrElse saveAsReleaseVersion = calmeZo.Aegis.Base.Version.Aegis_2021_2 Then
             version = 2
-        ElseIf saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.A957 Then
+        ElseIf saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2022_1 Then
             version = 3
         Else
             Throw New VersionToWriteNotSupportedException(Me)

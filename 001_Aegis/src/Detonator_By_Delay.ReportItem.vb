@@ -209,11 +209,11 @@ Public Class DetonatorByDelayTable
         WriteParentToStream(outputStream, saveAsReleaseVersion)
 
         bw = New System.IO.BinaryWriter(outputStream)
-        ' Up to ALEXA writes layout 1, BENJI or later writes layout 2, and any release in between
+        ' Up to Aegis_2021_2 writes layout 1, Aegis_2021_3 or later writes layout 2, and any release in between
         ' throws.
-        If saveAsReleaseVersion <= calmeZo.Aegis.Base.Version.ALEXA Then
+        If saveAsReleaseVersion <= calmeZo.Aegis.Base.Version.Aegis_2021_2 Then
             lVersion = 1
-        ElseIf saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.BENJI Then
+        ElseIf saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             lVersion = 2
         Else
             Throw New VersionToWriteNotSupportedException(Me)

@@ -195,11 +195,11 @@ Public Class DetonatorCountTable
         Dim bw As System.IO.BinaryWriter
         Dim lVersion As Integer
         bw = New System.IO.BinaryWriter(outputStream)
-        ' Up to ALEXA writes layout 1, BENJI or later writes layout 2, and any release in between
+        ' Up to Aegis_2021_2 writes layout 1, Aegis_2021_3 or later writes layout 2, and any release in between
         ' throws. Layout 2 is version, context, True, then child data.
-        If saveAsReleaseVersion <= calmeZo.Aegis.Base.Version.ALEXA Then
+        If saveAsReleaseVersion <= calmeZo.Aegis.Base.Version.Aegis_2021_2 Then
             lVersion = 1
-        ElseIf saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.BENJI Then
+        ElseIf saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             lVersion = 2
         Else
             Throw New VersionToWriteNotSupportedException(Me)

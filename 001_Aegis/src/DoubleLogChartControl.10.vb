@@ -43,7 +43,7 @@ Partial Public Class DoubleLogChartControl
 
         ' The text is rebuilt only when the pointer has moved to a new pixel and tooltips are
         ' enabled. Repeated MouseMove events at the same pixel leave it untouched.
-        If previousPoint <> mousePoint AndAlso flagToolTipEnabled Then
+        If previousPoint <> mousePoint AndAlso IsToolTipOn Then
             ToolTip1.Active = True
 
             If Not seriesColor.Name = "Transparent" Then ToolTip1.ForeColor = seriesColor
@@ -51,15 +51,15 @@ Partial Public Class DoubleLogChartControl
             ToolTip1.AutoPopDelay = 32000
             If Not IsPPVShown Then
 
-                ys = FormatDecimal(yValue, formatty, DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
-                xys = FormatDecimal(xValue, formattx, DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
-                rs = FormatDecimal(r, formattx, DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+                ys = DoubleExtensions.FormatDecimal(yValue, CurrentYAxisConverter, DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+                xys = DoubleExtensions.FormatDecimal(xValue, CurrentSDConverter, DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+                rs = DoubleExtensions.FormatDecimal(r, CurrentSDConverter, DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
 
                 ' The same three values are formatted again with the base-unit flag inverted, so
                 ' the text carries them in a second unit form.
-                xu = FormatDecimal(xValue, formattx, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
-                yu = FormatDecimal(yValue, formatty, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
-                ru = FormatDecimal(r, formattx, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+                xu = DoubleExtensions.FormatDecimal(xValue, CurrentSDConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+                yu = DoubleExtensions.FormatDecimal(yValue, CurrentYAxisConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+                ru = DoubleExtensions.FormatDecimal(r, CurrentSDConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
 
                 xyz = String.Format("{0}{4}{1}{6}{2}{5}{4}{3}{7}{5}{8}", seriesName, Environment.NewLine, Me.hyperLinkXAxis, xys, xu, Environment.NewLine, Me.hyperLinkCalculated, ys, yu, Environment.NewLine, Me.hyperLinkYAxis, rs, ru)
                 ToolTip1.SetToolTip(Chart1, xyz)
@@ -70,24 +70,24 @@ Partial Public Class DoubleLogChartControl
 
     Public Sub UpdateChart(ByVal line As UUBase.Common.Core.Break.AttenuationReflectionLine)
         ' The list is replaced, not appended to. Nothing leaves the chart with no lines.
-        mLineList.Clear()
+        m_lstLineSetList.Clear()
         If Not line Is Nothing Then
-            mLineList.Add(line)
+            m_lstLineSetList.Add(line)
         End If
         Dim p As Double = 0.0
         Dim v As Double = 0.0
         Dim w As Double = 0.0
         Dim u As Double = 0.0
-        GetMinMaxDoubleLogChartXY(p, v, w, u)
+        calculateAndSetAxisBoundaries(p, v, w, u)
 
         UpdatePlot()
         UpdatePlot()
     End Sub
 
     Public Sub UpdateChart(line As List(Of UUBase.Common.Core.Break.AttenuationReflectionLine))
-        mLineList.Clear()
+        m_lstLineSetList.Clear()
         If Not line Is Nothing Then
-            mLineList.AddRange(line)
+            m_lstLineSetList.AddRange(line)
         End If
 
         Dim p As Double = 0.0
@@ -95,7 +95,7 @@ Partial Public Class DoubleLogChartControl
         Dim w As Double = 0.0
         Dim u As Double = 0.0
 
-        GetMinMaxDoubleLogChartXY(p, v, w, u)
+        calculateAndSetAxisBoundaries(p, v, w, u)
         UpdatePlot()
         UpdatePlot()
     End Sub
@@ -119,20 +119,20 @@ Partial Public Class DoubleLogChartControl
 
     Public Sub DisplayCorrectAxisUnitTitles()
         ' The X title shows the unit name of the scaled-distance converter, and the Y title shows
-        ' the unit name from axex, both at their target index.
+        ' the unit name from CurrentYAxisConverter, both at their target index.
         Dim pas As String = CurrentSDConverter.getName(CurrentSDConverter.TargetIndex)
-        Dim ppvs As String = axex.getName(axex.TargetIndex)
+        Dim ppvs As String = CurrentYAxisConverter.getName(CurrentYAxisConverter.TargetIndex)
 
         If IsPPVShown Then
             ' The titles are looked up by name. hyperLinkYAxis and hyperLinkXAxis must match the
             ' names of existing titles, or the lookup fails.
-            Chart1.Titles.Item(hyperLinkYAxis).Text = String.Format(UiResourceMgr.GetString(StringId.Units_FlyrockPpvAxisDisplay), hyperLinkFitted, ppvs)
+            Chart1.Titles.Item(hyperLinkYAxis).Text = String.Format(AxisTitleFormat, hyperLinkFitted, ppvs)
         Else
-            Chart1.Titles.Item(hyperLinkYAxis).Text = String.Format(UiResourceMgr.GetString(StringId.Units_FlyrockPpvAxisDisplay), hyperLinkCalculated, ppvs)
+            Chart1.Titles.Item(hyperLinkYAxis).Text = String.Format(AxisTitleFormat, hyperLinkCalculated, ppvs)
         End If
 
 
-        Chart1.Titles.Item(hyperLinkXAxis).Text = String.Format(UiResourceMgr.GetString(StringId.Units_FlyrockPpvAxisDisplay), hyperLinkXAxis, pas)
+        Chart1.Titles.Item(hyperLinkXAxis).Text = String.Format(AxisTitleFormat, hyperLinkXAxis, pas)
 
     End Sub
 
@@ -173,7 +173,7 @@ Partial Public Class DoubleLogChartControl
     End Sub
 
     Private Sub ToolTip1_Popup(ByVal sender As Object, ByVal e As System.Windows.Forms.PopupEventArgs) Handles ToolTip1.Popup
-        Dim f As New Font(UiResourceMgr.GetString(StringId.Units_ToolTipTextFont), 9)
+        Dim f As New Font(Me.Font.FontFamily, 9)
         Try
             If Me.CanBeReflected Then
                 ' The reflection tooltip is 12 pixels taller than the plain one (62 against 50).
@@ -191,12 +191,12 @@ Partial Public Class DoubleLogChartControl
     Protected Overrides Sub OnMouseLeave(e As EventArgs)
         MyBase.OnMouseLeave(e)
         Me.previousPoint3D = Nothing
-        ClearMouseMove()
+        HideChartCursors()
     End Sub
 
 
     Public Sub Chart1_MouseLeave()
-        ClearMouseMove()
+        HideChartCursors()
     End Sub
 
     Public Sub Chart1_MouseMove1(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Chart1.MouseMove
@@ -225,7 +225,7 @@ Partial Public Class DoubleLogChartControl
         ' Pointers within 1 pixel of the left or right end of the X axis count as outside. On the
         ' Y axis, pixel values grow downward, so the maximum maps to top.
         If coor.X >= max - 1.0R OrElse coor.X <= min + 1.0R OrElse coor.Y <= top OrElse coor.Y >= btm Then
-            ClearMouseMove()
+            HideChartCursors()
             Exit Sub
         End If
 
@@ -249,8 +249,8 @@ Partial Public Class DoubleLogChartControl
                     End If
                     ' Distance is converted to base units, the first line's curve is evaluated
                     ' there, and the stress is converted back to the displayed Y unit.
-                    yCoord = axex.ConvertFromBase(LineSetList.First.DefaultCurve.getPaStressAt(CurrentSDConverter.ConvertToBase(xCoord)))
-                    ShowReflectionMouseMove(coor, xCoord, yCoord)
+                    yCoord = CurrentYAxisConverter.ConvertFromBase(LineSetList.First.DefaultCurve.getPaStressAt(CurrentSDConverter.ConvertToBase(xCoord)))
+                    getDataTipForLineSets(coor, xCoord, yCoord)
 
                 ElseIf (Not LineSetList.First.DataPoints Is Nothing AndAlso LineSetList.First.DataPoints.Count <> 0) OrElse
                        (Not LineSetList.First.ExcludedDataPoints Is Nothing AndAlso LineSetList.First.ExcludedDataPoints.Count <> 0) Then
@@ -278,37 +278,37 @@ Partial Public Class DoubleLogChartControl
                         ' Outside the X span of the data, the markers are cleared and the point is
                         ' recorded without showing a tooltip.
                         If mousex < minx OrElse mousex > maxx Then
-                            ClearMouseMoveMarkers()
+                            HideToolTipAndCursorY()
                             Me.previousPoint = coor
                             Return
                         End If
                     End If
 
                     If LineSetList.Count = 1 Then
-                        FuncOneMoreLine1(coor)
+                        getDataTipForDataAndMajor(coor)
                     Else
-                        FuncOneMoreLine2(coor)
+                        getDataTipForAllCurves(coor)
                     End If
 
                 ElseIf LineSetList.First.DefaultCurve.BValue <= 0 Then
-                    ClearMouseMoveMarkers()
+                    HideToolTipAndCursorY()
                     Exit Sub
 
                 Else
                     xCoord = Math.Round(Math.Pow(10, Chart1.ChartAreas(0).AxisX.PixelPositionToValue(coor.X)), 4, MidpointRounding.AwayFromZero)
-                    yCoord = axex.ConvertFromBase(LineSetList(0).DefaultCurve.getPaStressAt(CurrentSDConverter.ConvertToBase(xCoord)))
+                    yCoord = CurrentYAxisConverter.ConvertFromBase(LineSetList(0).DefaultCurve.getPaStressAt(CurrentSDConverter.ConvertToBase(xCoord)))
 
                     Dim ser As Series
 
                     ' A first line without a name tag uses FitSeries. Any named line uses
-                    ' mFitSeries.
+                    ' AltFitSeries.
                     If LineSetList.First.NameTag = String.Empty Then
                         ser = FitSeries
                     Else
-                        ser = mFitSeries
+                        ser = AltFitSeries
                     End If
 
-                    ShowSeriesToolTip(xCoord, yCoord, coor, ser, -1.0R)
+                    drawDataPoint(xCoord, yCoord, coor, ser, -1.0R)
                 End If
             End If
         End If

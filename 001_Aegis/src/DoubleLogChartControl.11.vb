@@ -25,16 +25,8 @@ Partial Public Class DoubleLogChartControl
     ''' <summary>
     ''' The first entry is read as the major line set by the data-point tips.
     ''' </summary>
-    Public ReadOnly Property LineSetList As List(Of AttenuationReflectionLine)
-
-    Public Property XMin As Double
-    Public Property XMax As Double
-
-    Public Property DataPointColor As Color
-
-    Public ReadOnly Property FitSeries As DataVisualization.Charting.Series
-
-    Public Property MarkerList As ExtendedBindingList(Of PointMarker)
+    ' LineSetList, XMin, XMax, DataPointColor, FitSeries and MarkerList are the control's own
+    ' properties (DoubleLogChartControl.2, .3, .4 and .5).
 
 #End Region
 
@@ -58,7 +50,7 @@ Partial Public Class DoubleLogChartControl
             ' The Y axis is logarithmic, so the pixel maps to log10 of the stress. Pow(10, ...)
             ' turns it back into a stress, and the two candidate points are compared by plain
             ' stress difference rather than by pixels.
-            Dim displayvalue As Double = System.Math.Pow(10, Chart1.ChartAreas("action").AxisY.PixelPositionToValue(cursor.Y))
+            Dim displayvalue As Double = System.Math.Pow(10, Chart1.ChartAreas("ChartArea1").AxisY.PixelPositionToValue(cursor.Y))
             If System.Math.Abs(cursorPoint.y - displayvalue) < System.Math.Abs(cursorPoint2.y - displayvalue) Then
                 drawingPoint = cursorPoint
                 pointSeries = ExcludedDataPointSeries
@@ -69,21 +61,21 @@ Partial Public Class DoubleLogChartControl
         End If
 
         ' get stress values on major and reflection curve at the cursor position
-        Dim xAxisLocation As Double = System.Math.Round(System.Math.Pow(10, Chart1.ChartAreas("action").AxisX.PixelPositionToValue(cursor.X)), 4, MidpointRounding.AwayFromZero)
-        Dim mainYvalue As Double = AcsUnitConverter.ConvertFromBase(LineSetList.First().DefaultCurve.getPaStressAt(CurrentSDConverter.ConvertToBase(xAxisLocation)))
+        Dim xAxisLocation As Double = System.Math.Round(System.Math.Pow(10, Chart1.ChartAreas("ChartArea1").AxisX.PixelPositionToValue(cursor.X)), 4, MidpointRounding.AwayFromZero)
+        Dim mainYvalue As Double = CurrentYAxisConverter.ConvertFromBase(LineSetList.First().DefaultCurve.getPaStressAt(CurrentSDConverter.ConvertToBase(xAxisLocation)))
 
-        Dim xAxisLocation2 As Double = System.Math.Round(System.Math.Pow(10, Chart1.ChartAreas("action").AxisX.PixelPositionToValue(cursor.X)), 4, MidpointRounding.AwayFromZero)
+        Dim xAxisLocation2 As Double = System.Math.Round(System.Math.Pow(10, Chart1.ChartAreas("ChartArea1").AxisX.PixelPositionToValue(cursor.X)), 4, MidpointRounding.AwayFromZero)
         ' Index 1 requires LineSetList to hold at least two entries. The first is treated as the
         ' major curve and the second as the reflection curve.
-        Dim reflectionYvalue As Double = AcsUnitConverter.ConvertFromBase(LineSetList(1).DefaultCurve.getPaStressAt(CurrentSDConverter.ConvertToBase(xAxisLocation2)))
+        Dim reflectionYvalue As Double = CurrentYAxisConverter.ConvertFromBase(LineSetList(1).DefaultCurve.getPaStressAt(CurrentSDConverter.ConvertToBase(xAxisLocation2)))
 
-        Dim distmajorstress As Double = System.Math.Abs(cursor.Y - Chart1.ChartAreas("action").AxisY.ValueToPixelPosition(mainYvalue))
+        Dim distmajorstress As Double = System.Math.Abs(cursor.Y - Chart1.ChartAreas("ChartArea1").AxisY.ValueToPixelPosition(mainYvalue))
         ' A major curve with B <= 0 gets an infinite distance, so it can never be chosen.
         If LineSetList(0).DefaultCurve.BValue <= 0 Then
             distmajorstress = Double.PositiveInfinity
         End If
 
-        Dim distreflectionstress As Double = System.Math.Abs(cursor.Y - Chart1.ChartAreas("action").AxisY.ValueToPixelPosition(reflectionYvalue))
+        Dim distreflectionstress As Double = System.Math.Abs(cursor.Y - Chart1.ChartAreas("ChartArea1").AxisY.ValueToPixelPosition(reflectionYvalue))
         If LineSetList(1).DefaultCurve.BValue <= 0 Then
             distreflectionstress = Double.PositiveInfinity
         End If
@@ -98,11 +90,11 @@ Partial Public Class DoubleLogChartControl
         ' tip is hidden.
         If drawingPoint Is Nothing Then
             If Double.IsPositiveInfinity(distmajorstress) AndAlso Double.IsPositiveInfinity(distreflectionstress) Then
-                hideDataTip()
+                HideToolTipAndCursorY()
                 Return
             End If
 
-            Dim curveSeries As DataVisualization.Charting.Series = If(distmajorstress < distreflectionstress OrElse Double.IsNaN(reflectionYvalue), FitSeries, SecondFitSeries)
+            Dim curveSeries As DataVisualization.Charting.Series = If(distmajorstress < distreflectionstress OrElse Double.IsNaN(reflectionYvalue), FitSeries, AltFitSeries)
             Dim curveX As Double = If(distmajorstress < distreflectionstress OrElse Double.IsNaN(reflectionYvalue), xAxisLocation, xAxisLocation2)
             Dim curveY As Double = If(distmajorstress < distreflectionstress OrElse Double.IsNaN(reflectionYvalue), mainYvalue, reflectionYvalue)
             drawDataPoint(curveX, curveY, cursor, curveSeries)
@@ -110,8 +102,8 @@ Partial Public Class DoubleLogChartControl
         End If
 
         Dim pointX As Double = CurrentSDConverter.ConvertFromBase(drawingPoint.x)
-        Dim pointY As Double = AcsUnitConverter.ConvertFromBase(drawingPoint.y)
-        Dim distancePoint As Double = System.Math.Abs(cursor.Y - Chart1.ChartAreas("action").AxisY.ValueToPixelPosition(pointY))
+        Dim pointY As Double = CurrentYAxisConverter.ConvertFromBase(drawingPoint.y)
+        Dim distancePoint As Double = System.Math.Abs(cursor.Y - Chart1.ChartAreas("ChartArea1").AxisY.ValueToPixelPosition(pointY))
 
         ' On equal distances the data point wins first, then the major curve.
         If System.Math.Min(distancePoint, System.Math.Min(distmajorstress, distreflectionstress)) = distancePoint Then
@@ -119,19 +111,19 @@ Partial Public Class DoubleLogChartControl
         ElseIf System.Math.Min(distancePoint, System.Math.Min(distmajorstress, distreflectionstress)) = distmajorstress Then
             drawDataPoint(xAxisLocation, mainYvalue, cursor, FitSeries)
         Else
-            drawDataPoint(xAxisLocation2, reflectionYvalue, cursor, SecondFitSeries)
+            drawDataPoint(xAxisLocation2, reflectionYvalue, cursor, AltFitSeries)
         End If
     End Sub
 
     Private Sub getDataTipForDataAndMajor(cursor As Point)
         ' No tip is shown while the major curve has B <= 0.
         If LineSetList.First().DefaultCurve.BValue <= 0 Then
-            hideDataTip()
+            HideToolTipAndCursorY()
             Return
         End If
 
-        Dim xAxisLocation As Double = System.Math.Round(System.Math.Pow(10, Chart1.ChartAreas("action").AxisX.PixelPositionToValue(cursor.X)), 4, MidpointRounding.AwayFromZero)
-        Dim mainYvalue As Double = AcsUnitConverter.ConvertFromBase(LineSetList.First().DefaultCurve.getPaStressAt(CurrentSDConverter.ConvertToBase(xAxisLocation)))
+        Dim xAxisLocation As Double = System.Math.Round(System.Math.Pow(10, Chart1.ChartAreas("ChartArea1").AxisX.PixelPositionToValue(cursor.X)), 4, MidpointRounding.AwayFromZero)
+        Dim mainYvalue As Double = CurrentYAxisConverter.ConvertFromBase(LineSetList.First().DefaultCurve.getPaStressAt(CurrentSDConverter.ConvertToBase(xAxisLocation)))
 
         ' Used and excluded points are merged so that the closest point is searched over both.
         ' Null or empty lists are skipped.
@@ -145,10 +137,10 @@ Partial Public Class DoubleLogChartControl
         Dim cursorPoint As Point3 = getClosestDataPointToCursor(cursor, data)
         If cursorPoint IsNot Nothing Then
             Dim drawingPoint As Double = CurrentSDConverter.ConvertFromBase(cursorPoint.x)
-            Dim stressLocation As Double = AcsUnitConverter.ConvertFromBase(cursorPoint.y)
+            Dim stressLocation As Double = CurrentYAxisConverter.ConvertFromBase(cursorPoint.y)
 
-            Dim distancePoint As Double = System.Math.Abs(cursor.Y - Chart1.ChartAreas("action").AxisY.ValueToPixelPosition(stressLocation))
-            Dim distancePoint2 As Double = System.Math.Abs(cursor.Y - Chart1.ChartAreas("action").AxisY.ValueToPixelPosition(mainYvalue))
+            Dim distancePoint As Double = System.Math.Abs(cursor.Y - Chart1.ChartAreas("ChartArea1").AxisY.ValueToPixelPosition(stressLocation))
+            Dim distancePoint2 As Double = System.Math.Abs(cursor.Y - Chart1.ChartAreas("ChartArea1").AxisY.ValueToPixelPosition(mainYvalue))
 
             If distancePoint < distancePoint2 Then
                 drawDataPoint(drawingPoint, stressLocation, cursor, DataPointSeries)
@@ -176,13 +168,13 @@ Partial Public Class DoubleLogChartControl
         End If
 
         Dim d As Double = CurrentSDConverter.ConvertFromBase(previousDataPoint.x)
-        Dim dataref As Double = AcsUnitConverter.ConvertFromBase(previousDataPoint.y)
+        Dim dataref As Double = CurrentYAxisConverter.ConvertFromBase(previousDataPoint.y)
 
         ' Get distance from data point to cursor
-        Dim d_stress As Double = System.Math.Abs(cursor.Y - Chart1.ChartAreas("action").AxisY.ValueToPixelPosition(dataref))
+        Dim d_stress As Double = System.Math.Abs(cursor.Y - Chart1.ChartAreas("ChartArea1").AxisY.ValueToPixelPosition(dataref))
 
         ' Get distance from curve to cursor
-        Dim d_maj_stress As Double = System.Math.Abs(cursor.Y - Chart1.ChartAreas("action").AxisY.ValueToPixelPosition(stress))
+        Dim d_maj_stress As Double = System.Math.Abs(cursor.Y - Chart1.ChartAreas("ChartArea1").AxisY.ValueToPixelPosition(stress))
 
         ' The one-pixel allowance lets a data point win near-ties with the curve. For example,
         ' with the point 5 px from the cursor and the curve 4.5 px away, the data point is still
@@ -213,17 +205,17 @@ Partial Public Class DoubleLogChartControl
 
             ' The cursor is outside the range of the curve
             If (sdBase < minSD AndAlso lineSet.DefaultCurve.SDBoreholeWall > 0) OrElse (sdBase > maxSD AndAlso lineSet.DefaultCurve.SDBoreholeWall > 0) Then
-                hideDataTip()
+                HideToolTipAndCursorY()
                 _pointSeries = Nothing
                 Continue For
             End If
 
-            Dim curveStress As Double = AcsUnitConverter.ConvertFromBase(lineSet.DefaultCurve.getPaStressAt(CurrentSDConverter.ConvertToBase(sd)))
+            Dim curveStress As Double = CurrentYAxisConverter.ConvertFromBase(lineSet.DefaultCurve.getPaStressAt(CurrentSDConverter.ConvertToBase(sd)))
             Dim reflectionStress As Double = Double.PositiveInfinity
             ' A reflection stress is computed only for a positive K and a negative B. Otherwise it
             ' stays infinite.
             If lineSet.ReflectionCurve.KValue > 0 AndAlso lineSet.ReflectionCurve.BValue < 0 Then
-                reflectionStress = AcsUnitConverter.ConvertFromBase(AttenuationCalculations.getPaStressAt(CurrentSDConverter.ConvertToBase(sd), lineSet.ReflectionCurve.KValue, lineSet.ReflectionCurve.BValue))
+                reflectionStress = CurrentYAxisConverter.ConvertFromBase(AttenuationStressAt(CurrentSDConverter.ConvertToBase(sd), lineSet.ReflectionCurve.KValue, lineSet.ReflectionCurve.BValue))
             End If
 
             Dim reflectionDistance As Double = Double.PositiveInfinity
@@ -231,10 +223,10 @@ Partial Public Class DoubleLogChartControl
             ' The fitted curve counts only strictly between the borehole wall and the free face.
             ' When FreeFace is not positive, a positive scaled distance never passes this test.
             If sdBase < lineSet.DefaultCurve.FreeFace AndAlso sdBase > lineSet.DefaultCurve.SDBoreholeWall Then
-                curveDistance = System.Math.Abs(cursor.Y - Chart1.ChartAreas("action").AxisY.ValueToPixelPosition(curveStress))
+                curveDistance = System.Math.Abs(cursor.Y - Chart1.ChartAreas("ChartArea1").AxisY.ValueToPixelPosition(curveStress))
             End If
-            If ReflectionSeries.Points.Count > 1 AndAlso sdBase < lineSet.DefaultCurve.FreeFace Then
-                reflectionDistance = System.Math.Abs(cursor.Y - Chart1.ChartAreas("action").AxisY.ValueToPixelPosition(reflectionStress))
+            If ReflectedFitSeries.Points.Count > 1 AndAlso sdBase < lineSet.DefaultCurve.FreeFace Then
+                reflectionDistance = System.Math.Abs(cursor.Y - Chart1.ChartAreas("ChartArea1").AxisY.ValueToPixelPosition(reflectionStress))
             End If
 
             ' Comparing against closestDistance means a later line set replaces an earlier one
@@ -248,7 +240,7 @@ Partial Public Class DoubleLogChartControl
                     closestSeries = FitSeries
                 Else
                     closestStress = curveStress
-                    closestSeries = SecondFitSeries
+                    closestSeries = AltFitSeries
                 End If
                 ' A fitted-curve hit clears the recorded free face, and a reflection hit stores it
                 ' for the distance shown in the tip.
@@ -257,10 +249,10 @@ Partial Public Class DoubleLogChartControl
             ElseIf reflectionDistance = System.Math.Min(System.Math.Min(curveDistance, reflectionDistance), closestDistance) Then
                 If lineSet.NameTag = "" Then
                     closestStress = reflectionStress
-                    closestSeries = ReflectionSeries
+                    closestSeries = ReflectedFitSeries
                 Else
                     closestStress = reflectionStress
-                    closestSeries = SecondReflectionSeries
+                    closestSeries = AltReflectedFitSeries
                 End If
                 freeFace = lineSet.DefaultCurve.FreeFace
                 closestDistance = reflectionDistance
@@ -273,7 +265,7 @@ Partial Public Class DoubleLogChartControl
 
         ' The distance is taken in base units and converted back for display. For a fitted curve
         ' freeFace stays -1, so the value is only meaningful for reflection tips.
-        Dim distanceToFreeFace As Double = CurrentSDConverter.ConvertFromBase(freeFace - CurrentSDConverter.ConvertToBase(System.Math.Pow(10, Chart1.ChartAreas("action").AxisX.PixelPositionToValue(cursor.X))))
+        Dim distanceToFreeFace As Double = CurrentSDConverter.ConvertFromBase(freeFace - CurrentSDConverter.ConvertToBase(System.Math.Pow(10, Chart1.ChartAreas("ChartArea1").AxisX.PixelPositionToValue(cursor.X))))
         ' These two fields are what setMarker reads, so only a tip chosen here can become a
         ' marker.
         _pointSeries = closestSeries
@@ -293,11 +285,11 @@ Partial Public Class DoubleLogChartControl
         End If
         Dim cursorPoint As Point3 = getClosestDataPointToCursor(cursor, data)
         If cursorPoint Is Nothing Then
-            hideDataTip()
+            HideToolTipAndCursorY()
             Return
         End If
         Dim drawingPoint As Double = CurrentSDConverter.ConvertFromBase(cursorPoint.x)
-        Dim stressLocation As Double = AcsUnitConverter.ConvertFromBase(cursorPoint.y)
+        Dim stressLocation As Double = CurrentYAxisConverter.ConvertFromBase(cursorPoint.y)
         drawDataPoint(drawingPoint, stressLocation, cursor, DataPointSeries)
     End Sub
 
@@ -308,25 +300,25 @@ Partial Public Class DoubleLogChartControl
         ' When base units are not displayed, every value passes through the display converters
         ' before it is shown. The crosshair below still uses the unconverted stress.
         If Not DisplayBaseUnits Then
-            displaySD = SDDisplayConverter.ConvertToBase(displaySD)
-            displayDistance = SDDisplayConverter.ConvertToBase(displayDistance)
-            displayStress = AcsUnitConverter.ConvertToBase(displayStress)
+            displaySD = CurrentSDConverter.ConvertToBase(displaySD)
+            displayDistance = CurrentSDConverter.ConvertToBase(displayDistance)
+            displayStress = CurrentYAxisConverter.ConvertToBase(displayStress)
         End If
 
-        ' SecondFitSeries matches no branch, so for it only the crosshair moves and no tip text is
+        ' AltFitSeries matches no branch, so for it only the crosshair moves and no tip text is
         ' shown.
         If series Is DataPointSeries Then
-            showDataTip(My.Resources.UI_Strings.str_Data_Points, displaySD, displayStress, DataPointColor, cursor)
-        ElseIf series Is ReflectionSeries OrElse series Is SecondReflectionSeries Then
-            showReflectionDataTip(My.Resources.UI_Strings.str_Reflected_Attenuation_Curve, displaySD, displayStress, series.Color, cursor, displayDistance)
+            ShowToolTips(My.Resources.UI_Strings.str_Data_Points, displaySD, displayStress, DataPointColor, cursor)
+        ElseIf series Is ReflectedFitSeries OrElse series Is AltReflectedFitSeries Then
+            ShowMyToolTip(My.Resources.UI_Strings.str_Reflected_Attenuation_Curve, displaySD, displayStress, series.Color, cursor, displayDistance)
         ElseIf series Is FitSeries Then
-            showDataTip(My.Resources.UI_Strings.str_Attenuation_Curve, displaySD, displayStress, series.Color, cursor)
+            ShowToolTips(My.Resources.UI_Strings.str_Attenuation_Curve, displaySD, displayStress, series.Color, cursor)
         End If
 
-        Chart1.ChartAreas("action").CursorY.LineWidth = 1
+        Chart1.ChartAreas("ChartArea1").CursorY.LineWidth = 1
         ' The crosshair takes log10 of the stress because the axis is logarithmic. A stress of
         ' zero or less gives no usable position.
-        Chart1.ChartAreas("action").CursorY.SetCursorPosition(System.Math.Log10(stress))
+        Chart1.ChartAreas("ChartArea1").CursorY.SetCursorPosition(System.Math.Log10(stress))
     End Sub
 
     Private Sub Chart1_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Chart1.MouseDoubleClick
@@ -341,18 +333,33 @@ Partial Public Class DoubleLogChartControl
         Dim x As Double
         Dim y As Double
         If DisplayBaseUnits = False Then
-            x = SDDisplayConverter.ConvertToBase(_lastPoint.x)
-            y = StressDisplayConverter.ConvertToBase(_lastPoint.y)
+            x = CurrentSDConverter.ConvertToBase(_lastPoint.x)
+            y = CurrentYAxisConverter.ConvertToBase(_lastPoint.y)
         Else
             x = _lastPoint.x
             y = _lastPoint.y
         End If
         ' This follows the same rule as setMarker, but it does not refresh the markers or the
         ' plot.
-        If _pointSeries Is FitSeries OrElse _pointSeries Is ReflectionSeries Then
+        If _pointSeries Is FitSeries OrElse _pointSeries Is ReflectedFitSeries Then
             MarkerList.Add(New PointMarker(New Point2(x, y), _markerCount.ToString(), _pointSeries.Name))
             _markerCount += 1
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Starts the markers over for a newly shown reflection line: the markers set on the previous
+    ''' line, the last tip point and the marker count are dropped.
+    ''' </summary>
+    Public Sub reset_marker_click(line As AttenuationReflectionLine)
+        _lastPoint = Nothing
+        _pointSeries = Nothing
+        _markerCount = 0
+        ClearMarkers()
+    End Sub
+
+    Public Sub reset_marker_click1(line As AttenuationReflectionLine)
+        reset_marker_click(line)
     End Sub
 
     Public Sub setMarker()
@@ -363,17 +370,17 @@ Partial Public Class DoubleLogChartControl
                 x = _lastPoint.x
                 y = _lastPoint.y
             Else
-                x = SDDisplayConverter.ConvertToBase(_lastPoint.x)
-                y = StressDisplayConverter.ConvertToBase(_lastPoint.y)
+                x = CurrentSDConverter.ConvertToBase(_lastPoint.x)
+                y = CurrentYAxisConverter.ConvertToBase(_lastPoint.y)
             End If
 
-            ' Only FitSeries and ReflectionSeries hits become markers, so points on the second
+            ' Only FitSeries and ReflectedFitSeries hits become markers, so points on the second
             ' set's series are never saved.
-            If _pointSeries Is FitSeries OrElse _pointSeries Is ReflectionSeries Then
+            If _pointSeries Is FitSeries OrElse _pointSeries Is ReflectedFitSeries Then
                 ' The marker label is the current count, so the first marker is "0". The count is
                 ' raised only after the marker is added.
                 MarkerList.Add(New PointMarker(New Point2(x, y), _markerCount.ToString(), _pointSeries.Name))
-                refreshMarkers()
+                ClearMarkersFromChart()
                 _markerCount += 1
                 UpdatePlot()
             End If

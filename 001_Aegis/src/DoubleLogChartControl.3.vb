@@ -185,7 +185,7 @@ Partial Class DoubleLogChartControl
                 ' The first read takes the style the series already has. No change handler is
                 ' attached here, so edits to a style obtained only through this getter do not
                 ' repaint the series until it is passed back through the setter.
-                vtv = GetSeriesLineStyle(FitSeries)
+                vtv = GetLineStyleForSeries(FitSeries)
             End If
             Return vtv
         End Get
@@ -204,7 +204,7 @@ Partial Class DoubleLogChartControl
             End Select
 
             AddHandler vtv.PropertyChanged, AddressOf fitSeriesLineStyleChangedHandler
-            ApplySeriesLineStyle(FitSeries, vtv)
+            SetLineProperty(FitSeries, vtv)
             NotifyPropertyChanged(NameOf(LineStyleFitSeries))
         End Set
     End Property
@@ -214,7 +214,7 @@ Partial Class DoubleLogChartControl
     ''' </summary>
     Public Sub fitSeriesLineStyleChangedHandler(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
         NotifyPropertyChanged(NameOf(LineStyleFitSeries))
-        ApplySeriesLineStyle(FitSeries, vtv)
+        SetLineProperty(FitSeries, vtv)
     End Sub
 
     Private vtw As LineStyle2
@@ -222,7 +222,7 @@ Partial Class DoubleLogChartControl
     Public Property LineStylePredictedFitSeries() As LineStyle2
         Get
             If vtw Is Nothing Then
-                vtw = GetSeriesLineStyle(PredictedFitSeries)
+                vtw = GetLineStyleForSeries(PredictedFitSeries)
             End If
             Return vtw
         End Get
@@ -239,15 +239,15 @@ Partial Class DoubleLogChartControl
             ' One style drives both the predicted fit and the predicted reflected fit, so the two
             ' curves always look alike.
             AddHandler vtw.PropertyChanged, AddressOf predictedFitSeriesLineStyleChangedHandler
-            ApplySeriesLineStyle(PredictedFitSeries, vtw)
-            ApplySeriesLineStyle(PredictedReflectedFitSeries, vtw)
+            SetLineProperty(PredictedFitSeries, vtw)
+            SetLineProperty(PredictedReflectedFitSeries, vtw)
             NotifyPropertyChanged(NameOf(LineStylePredictedFitSeries))
         End Set
     End Property
     Public Sub predictedFitSeriesLineStyleChangedHandler(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
         NotifyPropertyChanged(NameOf(LineStylePredictedFitSeries))
-        ApplySeriesLineStyle(PredictedFitSeries, vtw)
-        ApplySeriesLineStyle(PredictedReflectedFitSeries, vtw)
+        SetLineProperty(PredictedFitSeries, vtw)
+        SetLineProperty(PredictedReflectedFitSeries, vtw)
     End Sub
 
     Private vtx As LineStyle2
@@ -255,7 +255,7 @@ Partial Class DoubleLogChartControl
   Public Property LineStyleAltFitSeries() As LineStyle2
     Get
       If vtx Is Nothing Then
-        vtx = GetSeriesLineStyle(AltFitSeries)
+        vtx = GetLineStyleForSeries(AltFitSeries)
       End If
       Return vtx
     End Get
@@ -268,14 +268,14 @@ Partial Class DoubleLogChartControl
       End Select
       vtx = Value
       AddHandler vtx.PropertyChanged, AddressOf AltFitSeriesLineStyleChangedHandler
-      ApplySeriesLineStyle(AltFitSeries, vtx)
+      SetLineProperty(AltFitSeries, vtx)
       NotifyPropertyChanged(NameOf(LineStyleAltFitSeries))
     End Set
   End Property
 
   Public Sub AltFitSeriesLineStyleChangedHandler(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
     NotifyPropertyChanged(NameOf(LineStyleAltFitSeries))
-    ApplySeriesLineStyle(AltFitSeries, vtx)
+    SetLineProperty(AltFitSeries, vtx)
   End Sub
 
 
@@ -284,7 +284,7 @@ Partial Class DoubleLogChartControl
   Public Property LineStyleReflectedFitSeries() As LineStyle2
     Get
       If vty Is Nothing Then
-        vty = GetSeriesLineStyle(ReflectedFitSeries)
+        vty = GetLineStyleForSeries(ReflectedFitSeries)
       End If
       Return vty
     End Get
@@ -297,12 +297,12 @@ Partial Class DoubleLogChartControl
       End Select
       vty = Value
       AddHandler vty.PropertyChanged, AddressOf ReflectedFitSeriesLineStyleChangedHandler
-      ApplySeriesLineStyle(ReflectedFitSeries, vty)
+      SetLineProperty(ReflectedFitSeries, vty)
             ' The anti-reflected series gets a fresh copy of this style's colour and thickness but
             ' is always dotted, so it stays visibly different from the reflected curve. Because it
             ' is a copy, edits to vty reach it only through the handler below, which builds a new
             ' copy on every change.
-            ApplySeriesLineStyle(AntiReflectedFitSeries, New LineStyle2 With {.Color = vty.Color, .Thickness = vty.Thickness, .DashStyle = Drawing2D.DashStyle.Dot})
+            SetLineProperty(AntiReflectedFitSeries, New LineStyle2 With {.Color = vty.Color, .Thickness = vty.Thickness, .DashStyle = Drawing2D.DashStyle.Dot})
             NotifyPropertyChanged(NameOf(LineStyleReflectedFitSeries))
     End Set
   End Property
@@ -310,8 +310,8 @@ Partial Class DoubleLogChartControl
         NotifyPropertyChanged(NameOf(LineStyleReflectedFitSeries))
         ' This rebuilds the dotted copy from the current colour and thickness, since the
         ' anti-reflected series holds no link to vty.
-        ApplySeriesLineStyle(AntiReflectedFitSeries, New LineStyle2 With {.Color = vty.Color, .Thickness = vty.Thickness, .DashStyle = Drawing2D.DashStyle.Dot})
-        ApplySeriesLineStyle(ReflectedFitSeries, vty)
+        SetLineProperty(AntiReflectedFitSeries, New LineStyle2 With {.Color = vty.Color, .Thickness = vty.Thickness, .DashStyle = Drawing2D.DashStyle.Dot})
+        SetLineProperty(ReflectedFitSeries, vty)
   End Sub
 
     Private vtz As LineStyle2
@@ -319,7 +319,7 @@ Partial Class DoubleLogChartControl
   Public Property LineStyleAltReflectedFitSeries() As LineStyle2
     Get
       If vtz Is Nothing Then
-        vtz = GetSeriesLineStyle(AltReflectedFitSeries)
+        vtz = GetLineStyleForSeries(AltReflectedFitSeries)
       End If
       Return vtz
     End Get
@@ -332,17 +332,17 @@ Partial Class DoubleLogChartControl
       End Select
       vtz = Value
       AddHandler vtz.PropertyChanged, AddressOf AltReflectedFitSeriesLineStyleChangedHandler
-      ApplySeriesLineStyle(AltReflectedFitSeries, vtz)
+      SetLineProperty(AltReflectedFitSeries, vtz)
             ' The alt reflected and anti alt reflected series share the same style object and
             ' always change together, unlike the dotted reflected pair.
-            ApplySeriesLineStyle(AntiAltReflectedFitSeries, vtz)
+            SetLineProperty(AntiAltReflectedFitSeries, vtz)
             NotifyPropertyChanged(NameOf(LineStyleAltReflectedFitSeries))
     End Set
   End Property
   Public Sub AltReflectedFitSeriesLineStyleChangedHandler(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
     NotifyPropertyChanged(NameOf(LineStyleAltReflectedFitSeries))
-    ApplySeriesLineStyle(AltReflectedFitSeries, vtz)
-    ApplySeriesLineStyle(AntiAltReflectedFitSeries, vtz)
+    SetLineProperty(AltReflectedFitSeries, vtz)
+    SetLineProperty(AntiAltReflectedFitSeries, vtz)
   End Sub
 
 
@@ -351,7 +351,7 @@ Partial Class DoubleLogChartControl
   Public Property LineStyleDCSSeries() As LineStyle2
     Get
       If vua Is Nothing Then
-        vua = GetSeriesLineStyle(DCSSeries)
+        vua = GetLineStyleForSeries(NamedSeries1)
       End If
       Return vua
     End Get
@@ -364,13 +364,13 @@ Partial Class DoubleLogChartControl
       End Select
       vua = Value
       AddHandler vua.PropertyChanged, AddressOf DCSSeriesLineStyleChangedHandler
-      ApplySeriesLineStyle(DCSSeries, vua)
+      SetLineProperty(NamedSeries1, vua)
       NotifyPropertyChanged(NameOf(LineStyleDCSSeries))
     End Set
   End Property
   Public Sub DCSSeriesLineStyleChangedHandler(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
     NotifyPropertyChanged(NameOf(LineStyleDCSSeries))
-    ApplySeriesLineStyle(DCSSeries, vua)
+    SetLineProperty(NamedSeries1, vua)
   End Sub
 
     Private vub As LineStyle2
@@ -378,7 +378,7 @@ Partial Class DoubleLogChartControl
   Public Property LineStyleSCSSeries() As LineStyle2
     Get
       If vub Is Nothing Then
-        vub = GetSeriesLineStyle(SCSSeries)
+        vub = GetLineStyleForSeries(NamedSeries2)
       End If
       Return vub
     End Get
@@ -391,13 +391,13 @@ Partial Class DoubleLogChartControl
       End Select
       vub = Value
       AddHandler vub.PropertyChanged, AddressOf SCSSeriesLineStyleChangedHandler
-      ApplySeriesLineStyle(SCSSeries, vub)
+      SetLineProperty(NamedSeries2, vub)
       NotifyPropertyChanged(NameOf(LineStyleSCSSeries))
     End Set
   End Property
   Public Sub SCSSeriesLineStyleChangedHandler(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
     NotifyPropertyChanged(NameOf(LineStyleSCSSeries))
-    ApplySeriesLineStyle(SCSSeries, vub)
+    SetLineProperty(NamedSeries2, vub)
   End Sub
 
     Private vuc As LineStyle2
@@ -405,7 +405,7 @@ Partial Class DoubleLogChartControl
   Public Property LineStyleDTSSeries() As LineStyle2
     Get
       If vuc Is Nothing Then
-        vuc = GetSeriesLineStyle(DTSSeries)
+        vuc = GetLineStyleForSeries(NamedSeries3)
       End If
       Return vuc
     End Get
@@ -418,13 +418,13 @@ Partial Class DoubleLogChartControl
       End Select
       vuc = Value
       AddHandler vuc.PropertyChanged, AddressOf DTSSeriesLineStyleChangedHandler
-      ApplySeriesLineStyle(DTSSeries, vuc)
+      SetLineProperty(NamedSeries3, vuc)
       NotifyPropertyChanged(NameOf(LineStyleDTSSeries))
     End Set
   End Property
   Public Sub DTSSeriesLineStyleChangedHandler(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
     NotifyPropertyChanged(NameOf(LineStyleDTSSeries))
-    ApplySeriesLineStyle(DTSSeries, vuc)
+    SetLineProperty(NamedSeries3, vuc)
   End Sub
 
   Private vud As LineStyle2
@@ -432,7 +432,7 @@ Partial Class DoubleLogChartControl
   Public Property LineStyleSTSSeries() As LineStyle2
     Get
       If vud Is Nothing Then
-        vud = GetSeriesLineStyle(STSSeries)
+        vud = GetLineStyleForSeries(STSSeries)
       End If
       Return vud
     End Get
@@ -445,7 +445,7 @@ Partial Class DoubleLogChartControl
       End Select
       vud = Value
       AddHandler vud.PropertyChanged, AddressOf STSSeriesLineStyleChangedHandler
-      ApplySeriesLineStyle(STSSeries, vud)
+      SetLineProperty(STSSeries, vud)
       NotifyPropertyChanged(NameOf(LineStyleSTSSeries))
     End Set
   End Property

@@ -35,8 +35,8 @@ Partial Public Class DoubleLogChartControl
     ''' sender is.
     ''' </summary>
     Public Sub STSSeriesLineStyleChangedHandler(sender As Object, e As PropertyChangedEventArgs)
-        OnPropertyChanged(oRm.AwqD(44964))
-        UpdatePlot(StsSeries, vud)
+        NotifyPropertyChanged(k.agb.awqd(44964))
+        SetLineProperty(StsSeries, vud)
     End Sub
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
@@ -47,7 +47,7 @@ Partial Public Class DoubleLogChartControl
             ' exists fails. No PropertyChanged handler is attached here; only the setter
             ' subscribes.
             If vue Is Nothing Then
-                vue = GetLineStyleDefaultOrThrow(FreeFaceSeries)
+                vue = GetLineStyleForSeries(FreeFaceSeries)
             End If
 
             Return vue
@@ -66,12 +66,12 @@ Partial Public Class DoubleLogChartControl
                 ' from the field, not from the sender.
                 AddHandler vue.PropertyChanged, AddressOf FreeFaceSeriesLineStyleChangedHandler
 
-                UpdatePlot(FreeFaceSeries, vue)
-                UpdatePlot(FreeFaceSeries, vue)
+                SetLineProperty(FreeFaceSeries, vue)
+                SetLineProperty(FreeFaceSeries, vue)
 
                 ' The series is redrawn before PropertyChanged is raised, so listeners see the
                 ' chart already updated.
-                OnPropertyChanged(oRm.AwqD(44968))
+                NotifyPropertyChanged(k.agb.awqd(44968))
             End If
         End Set
     End Property
@@ -79,9 +79,9 @@ Partial Public Class DoubleLogChartControl
     Public Sub FreeFaceSeriesLineStyleChangedHandler(sender As Object, e As PropertyChangedEventArgs)
         ' In the handler the order is reversed: listeners are notified before the series is
         ' redrawn.
-        OnPropertyChanged(oRm.AwqD(44968))
-        UpdatePlot(FreeFaceSeries, vue)
-        UpdatePlot(FreeFaceSeries, vue)
+        NotifyPropertyChanged(k.agb.awqd(44968))
+        SetLineProperty(FreeFaceSeries, vue)
+        SetLineProperty(FreeFaceSeries, vue)
     End Sub
 
     ' Trial Free Face 
@@ -90,7 +90,7 @@ Partial Public Class DoubleLogChartControl
         Get
             ' Lazy default, as for the free-face style. This can throw if the series is missing.
             If vuf Is Nothing Then
-                vuf = GetLineStyleDefaultOrThrow(TrialFreeFaceSeries)
+                vuf = GetLineStyleForSeries(TrialFreeFaceSeries)
             End If
 
             Return vuf
@@ -106,18 +106,18 @@ Partial Public Class DoubleLogChartControl
 
                 AddHandler vuf.PropertyChanged, AddressOf TrialFreeFaceSeriesLineStyleChangedHandler
 
-                UpdatePlot(TrialFreeFaceSeries, vuf)
-                UpdatePlot(TrialFreeFaceSeries, vuf)
+                SetLineProperty(TrialFreeFaceSeries, vuf)
+                SetLineProperty(TrialFreeFaceSeries, vuf)
 
-                OnPropertyChanged(oRm.AwqD(44972))
+                NotifyPropertyChanged(k.agb.awqd(44972))
             End If
         End Set
     End Property
 
     Public Sub TrialFreeFaceSeriesLineStyleChangedHandler(sender As Object, e As PropertyChangedEventArgs)
-        OnPropertyChanged(oRm.AwqD(44972))
-        UpdatePlot(TrialFreeFaceSeries, vuf)
-        UpdatePlot(TrialFreeFaceSeries, vuf)
+        NotifyPropertyChanged(k.agb.awqd(44972))
+        SetLineProperty(TrialFreeFaceSeries, vuf)
+        SetLineProperty(TrialFreeFaceSeries, vuf)
     End Sub
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
@@ -125,7 +125,7 @@ Partial Public Class DoubleLogChartControl
         Get
             ' Lazy default, as for the free-face style. This can throw if the series is missing.
             If vug Is Nothing Then
-                vug = GetLineStyleDefaultOrThrow(BoreholeWallSeries)
+                vug = GetLineStyleForSeries(BoreholeWallSeries)
             End If
 
             Return vug
@@ -140,17 +140,17 @@ Partial Public Class DoubleLogChartControl
                 vug = value
                 AddHandler vug.PropertyChanged, AddressOf BoreholeWallSeriesLineStyleChangedHandler
 
-                UpdatePlot(BoreholeWallSeries, vug)
-                UpdatePlot(BoreholeWallSeries, vug)
-                OnPropertyChanged(oRm.AwqD(44976))
+                SetLineProperty(BoreholeWallSeries, vug)
+                SetLineProperty(BoreholeWallSeries, vug)
+                NotifyPropertyChanged(k.agb.awqd(44976))
             End If
         End Set
     End Property
 
     Public Sub BoreholeWallSeriesLineStyleChangedHandler(sender As Object, e As PropertyChangedEventArgs)
-        OnPropertyChanged(oRm.AwqD(44976))
-        UpdatePlot(BoreholeWallSeries, vug)
-        UpdatePlot(BoreholeWallSeries, vug)
+        NotifyPropertyChanged(k.agb.awqd(44976))
+        SetLineProperty(BoreholeWallSeries, vug)
+        SetLineProperty(BoreholeWallSeries, vug)
     End Sub
 #End Region
 
@@ -175,7 +175,7 @@ Partial Public Class DoubleLogChartControl
                 Case Not value
                     ' String.Format is called here with no arguments, so any placeholder in the
                     ' format string would raise a FormatException.
-                    Dim axisLabelStringNoComma As String = String.Format(oRm.AwqD(44980))
+                    Dim axisLabelStringNoComma As String = String.Format(k.agb.awqd(44980))
                     ' Only the Y axis of the first chart area is changed; the X axis keeps its own
                     ' label format.
                     Chart1.ChartAreas(0).AxisY.LabelStyle.Format = axisLabelStringNoComma
@@ -183,7 +183,7 @@ Partial Public Class DoubleLogChartControl
                 Case value
                     ' The argument is a run of 300 '#' characters, which is inserted into the
                     ' format at its placeholder.
-                    Dim axisLabelStringWithComma As String = String.Format(oRm.AwqD(43936), New String("#"c, 300))
+                    Dim axisLabelStringWithComma As String = String.Format(k.agb.awqd(43936), New String("#"c, 300))
                     Chart1.ChartAreas(0).AxisY.LabelStyle.Format = axisLabelStringWithComma
             End Select
         End Set
@@ -203,7 +203,7 @@ Partial Public Class DoubleLogChartControl
             ' The legend is looked up by name on each access, so renaming it in the chart breaks
             ' this setter.
             Legend.Enabled = vui
-            OnPropertyChanged(oRm.AwqD(40844))
+            NotifyPropertyChanged(k.agb.awqd(40844))
         End Set
     End Property
 
@@ -216,7 +216,7 @@ Partial Public Class DoubleLogChartControl
         End Get
         Set(ByVal value As Boolean)
             vuj = value
-            OnPropertyChanged(oRm.AwqD(44984))
+            NotifyPropertyChanged(k.agb.awqd(44984))
         End Set
     End Property
 
@@ -231,7 +231,7 @@ Partial Public Class DoubleLogChartControl
             vuk = value
             ' Legend3 is shown or hidden independently of the main legend.
             Legend3.Enabled = value
-            OnPropertyChanged(oRm.AwqD(44988))
+            NotifyPropertyChanged(k.agb.awqd(44988))
         End Set
     End Property
 
@@ -246,10 +246,10 @@ Partial Public Class DoubleLogChartControl
             vul = value
             ' The chart area is found by name here but by index 0 in UseAxisCommaFormatting. Both
             ' must refer to the same area.
-            Chart1.ChartAreas(oRm.AwqD(27960)).AxisX.MinorGrid.Enabled = vul
+            Chart1.ChartAreas(k.agb.awqd(27960)).AxisX.MinorGrid.Enabled = vul
             ' Both axes always share one minor-grid setting.
-            Chart1.ChartAreas(oRm.AwqD(27960)).AxisY.MinorGrid.Enabled = vul
-            OnPropertyChanged(oRm.AwqD(40848))
+            Chart1.ChartAreas(k.agb.awqd(27960)).AxisY.MinorGrid.Enabled = vul
+            NotifyPropertyChanged(k.agb.awqd(40848))
         End Set
     End Property
 #End Region
@@ -290,133 +290,133 @@ Partial Public Class DoubleLogChartControl
         Get
             ' Each series accessor looks the series up by name on every read. Nothing is cached,
             ' so removing or renaming a series in the chart makes its accessor fail.
-            Return Chart1.Series(oRm.AwqD(44860))
+            Return Chart1.Series(k.agb.awqd(44860))
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Public ReadOnly Property OriginalReflectionPointSeries As Series
         Get
-            Return Chart1.Series(oRm.AwqD(44800))
+            Return Chart1.Series(k.agb.awqd(44800))
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Private ReadOnly Property Legend As Legend
         Get
-            Return Chart1.Legends(oRm.AwqD(27984))
+            Return Chart1.Legends(k.agb.awqd(27984))
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Private ReadOnly Property Legend3 As Legend
         Get
-            Return Chart1.Legends(oRm.AwqD(44784))
+            Return Chart1.Legends(k.agb.awqd(44784))
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Private ReadOnly Property BoreholeWallSeries As Series
         Get
-            Return Chart1.Series(oRm.AwqD(44816))
+            Return Chart1.Series(k.agb.awqd(44816))
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Private ReadOnly Property FreeFaceSeries As Series
         Get
-            Return Chart1.Series(oRm.AwqD(44812))
+            Return Chart1.Series(k.agb.awqd(44812))
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Private ReadOnly Property TrialFreeFaceSeries As Series
         Get
-            Return Chart1.Series(oRm.AwqD(44856))
+            Return Chart1.Series(k.agb.awqd(44856))
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Private ReadOnly Property ExtraSeries1 As Series
         Get
-            Return Chart1.Series(oRm.AwqD(44872))
+            Return Chart1.Series(k.agb.awqd(44872))
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Public ReadOnly Property FitSeries As Series
         Get
-            Return Chart1.Series(oRm.AwqD(42316))
+            Return Chart1.Series(k.agb.awqd(42316))
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Private ReadOnly Property ExtraSeries2 As Series
         Get
-            Return Chart1.Series(oRm.AwqD(44840))
+            Return Chart1.Series(k.agb.awqd(44840))
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Private ReadOnly Property ExtraSeries3 As Series
         Get
-            Return Chart1.Series(oRm.AwqD(44820))
+            Return Chart1.Series(k.agb.awqd(44820))
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Private ReadOnly Property ExtraSeries4 As Series
         Get
-            Return Chart1.Series(oRm.AwqD(44824))
+            Return Chart1.Series(k.agb.awqd(44824))
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Private ReadOnly Property ExtraSeries5 As Series
         Get
-            Return Chart1.Series(oRm.AwqD(44808))
+            Return Chart1.Series(k.agb.awqd(44808))
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Private ReadOnly Property ExtraSeries6 As Series
         Get
-            Return Chart1.Series(oRm.AwqD(44848))
+            Return Chart1.Series(k.agb.awqd(44848))
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Private ReadOnly Property ExtraSeries7 As Series
         Get
-            Return Chart1.Series(oRm.AwqD(44852))
+            Return Chart1.Series(k.agb.awqd(44852))
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Private ReadOnly Property ExtraSeries8 As Series
         Get
-            Return Chart1.Series(oRm.AwqD(44844))
+            Return Chart1.Series(k.agb.awqd(44844))
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Private ReadOnly Property ExtraSeries9 As Series
         Get
-            Return Chart1.Series(oRm.AwqD(44864))
+            Return Chart1.Series(k.agb.awqd(44864))
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Private ReadOnly Property ExtraSeries10 As Series
         Get
-            Return Chart1.Series(oRm.AwqD(44832))
+            Return Chart1.Series(k.agb.awqd(44832))
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Private ReadOnly Property ExtraSeries11 As Series
         Get
-            Return Chart1.Series(oRm.AwqD(44868))
+            Return Chart1.Series(k.agb.awqd(44868))
         End Get
     End Property
 
@@ -461,7 +461,7 @@ Partial Public Class DoubleLogChartControl
             vuo = value
 
             UpdatePlot()
-            OnPropertyChanged(oRm.AwqD(44992))
+            NotifyPropertyChanged(k.agb.awqd(44992))
         End Set
     End Property
 
@@ -477,7 +477,7 @@ Partial Public Class DoubleLogChartControl
             vup = value
 
             UpdatePlot()
-            OnPropertyChanged(oRm.AwqD(44996))
+            NotifyPropertyChanged(k.agb.awqd(44996))
         End Set
     End Property
 
@@ -493,7 +493,7 @@ Partial Public Class DoubleLogChartControl
             vuq = value
 
             UpdatePlot()
-            OnPropertyChanged(oRm.AwqD(45000))
+            NotifyPropertyChanged(k.agb.awqd(45000))
         End Set
     End Property
 

@@ -48,7 +48,7 @@ Partial Public Class DoubleLogChartControl
         Set(value As Boolean)
             vur = value
             UpdatePlot()
-            OnPropertyChanged("ShowDCS")
+            NotifyPropertyChanged("ShowDCS")
         End Set
     End Property
 
@@ -72,7 +72,7 @@ Partial Public Class DoubleLogChartControl
 
                     ' The old points are cleared even when the new value is zero, so zero removes
                     ' the line but still stores 0 and raises the change.
-                    DynamicCompressiveStrengthSeries.Points.Clear()
+                    NamedSeries1.Points.Clear()
                     If value > 0 AndAlso CanBeReflected Then
                         ' The redraw runs before the flag is set, so during this redraw the flag
                         ' still holds its previous value.
@@ -81,7 +81,7 @@ Partial Public Class DoubleLogChartControl
                     Else
                         vut = False
                     End If
-                    OnPropertyChanged(PI_DYNAMIC_COMPRESSIVE_STRENGTH)
+                    NotifyPropertyChanged(PI_DYNAMIC_COMPRESSIVE_STRENGTH)
                 End If
             End If
         End Set
@@ -101,7 +101,7 @@ Partial Public Class DoubleLogChartControl
                     ' The input is in MPa and is stored in kPa, so 30 MPa is kept as 30000.
                     vuu = Pressure.Convert(value, Pressure.unit.MPa, Pressure.unit.kPa)
 
-                    StaticCompressiveStrengthSeries.Points.Clear()
+                    NamedSeries2.Points.Clear()
                     If value > 0 AndAlso CanBeReflected Then
                         UpdatePlot()
                         vuv = True
@@ -109,7 +109,7 @@ Partial Public Class DoubleLogChartControl
                         vuv = False
                     End If
 
-                    OnPropertyChanged(PI_STATIC_COMPRESSIVE_STRENGTH)
+                    NotifyPropertyChanged(PI_STATIC_COMPRESSIVE_STRENGTH)
                 End If
             End If
         End Set
@@ -129,14 +129,14 @@ Partial Public Class DoubleLogChartControl
                     ' The input is in MPa and is stored in kPa, so 12 MPa is kept as 12000.
                     vuw = Pressure.Convert(value, Pressure.unit.MPa, Pressure.unit.kPa)
 
-                    DynamicTensileStrengthSeries.Points.Clear()
+                    NamedSeries3.Points.Clear()
                     If value > 0 AndAlso CanBeReflected Then
                         UpdatePlot()
                         vux = True
                     Else
                         vux = False
                     End If
-                    OnPropertyChanged(PI_DYNAMIC_TENSILE_STRENGTH)
+                    NotifyPropertyChanged(PI_DYNAMIC_TENSILE_STRENGTH)
                 End If
             End If
         End Set
@@ -157,7 +157,7 @@ Partial Public Class DoubleLogChartControl
                     ' The input is in MPa and is stored in kPa, so 8 MPa is kept as 8000.
                     vuy = Pressure.Convert(value, Pressure.unit.MPa, Pressure.unit.kPa)
 
-                    StaticTensileStrengthSeries.Points.Clear()
+                    STSSeries.Points.Clear()
 
                     If value > 0 AndAlso CanBeReflected Then
                         UpdatePlot()
@@ -165,7 +165,7 @@ Partial Public Class DoubleLogChartControl
                     Else
                         vuz = False
                     End If
-                    OnPropertyChanged(PI_STATIC_TENSILE_STRENGTH)
+                    NotifyPropertyChanged(PI_STATIC_TENSILE_STRENGTH)
                 End If
             End If
 
@@ -195,7 +195,7 @@ Partial Public Class DoubleLogChartControl
         Set(value As Boolean)
             If vvb <> value Then
                 vvb = value
-                OnPropertyChanged("PreventClick")
+                NotifyPropertyChanged("PreventClick")
             End If
         End Set
     End Property
@@ -262,7 +262,7 @@ Partial Public Class DoubleLogChartControl
                 _OriginalReflectionPointList.RaiseListChangedEvents = True
             End If
             UpdatePlot()
-            OnPropertyChanged("OriginalReflectionPointList")
+            NotifyPropertyChanged("OriginalReflectionPointList")
         End Set
     End Property
 
@@ -279,7 +279,7 @@ Partial Public Class DoubleLogChartControl
         End Get
         Set(value As Boolean)
             vvf = value
-            OnPropertyChanged("IsStandAlone")
+            NotifyPropertyChanged("IsStandAlone")
         End Set
     End Property
 
@@ -391,7 +391,7 @@ Partial Public Class DoubleLogChartControl
             ' Assigning the property to itself runs its setter again with the new digit count
             ' already in place.
             UseAxisCommaFormatting = UseAxisCommaFormatting
-            OnPropertyChanged("DecimalDigitsPerAxis")
+            NotifyPropertyChanged("DecimalDigitsPerAxis")
             UpdatePlot()
         End Set
     End Property
@@ -405,7 +405,7 @@ Partial Public Class DoubleLogChartControl
             ' value actually changes.
             If vvh <> value Then
                 vvh = value
-                OnPropertyChanged("DisplayTrailingZeros")
+                NotifyPropertyChanged("DisplayTrailingZeros")
                 UpdatePlot()
             End If
         End Set
@@ -422,7 +422,7 @@ Partial Public Class DoubleLogChartControl
             vvi = value
 
             UpdatePlot()
-            OnPropertyChanged("IsCustomDataEntry")
+            NotifyPropertyChanged("IsCustomDataEntry")
         End Set
     End Property
 
@@ -463,19 +463,19 @@ Partial Public Class DoubleLogChartControl
         ' the reflection data and then drawn. Without reflection, the chart bounds are fixed and
         ' log-adjusted first, and the plotted x range comes from those adjusted bounds.
         If CanBeReflected Then
-            PrepareChartArea()
-            CalculateMaxAndMinBasedOnReflection(miny, maxy)
-            DetermineMinMaxXValueToPlot(miny, maxy, minx, maxx)
-            DetermineChartMinMaxtoDraw(templogxmin, templogxmax, miny, maxy)
-            DrawYGridAndLabel(templogxmin, templogxmax, miny, maxy)
-            DrawXGridAndDefineXLabels(miny, maxy)
+            resetChartLegend()
+            AdjustReflectionAxis(miny, maxy)
+            calculateAndSetAxisBoundaries(miny, maxy, minx, maxx)
+            findMinMax(templogxmin, templogxmax, miny, maxy)
+            drawFitCurves(templogxmin, templogxmax, miny, maxy)
+            DrawReflectionLines(miny, maxy)
         Else
-            PrepareChartArea()
-            DetermineChartMinMaxtoDraw(templogxmin, templogxmax, miny, maxy)
-            AdjustLogRange(templogxmin, templogxmax)
-            DetermineMinMaxXValueToPlot(templogxmin, templogxmax, minx, maxx)
-            DrawYGridAndLabel(templogxmin, templogxmax, miny, maxy)
-            DrawXGridAndDefineXLabels(miny, maxy)
+            resetChartLegend()
+            findMinMax(templogxmin, templogxmax, miny, maxy)
+            AdjustAttenuationAxis(templogxmin, templogxmax)
+            calculateAndSetAxisBoundaries(templogxmin, templogxmax, minx, maxx)
+            drawFitCurves(templogxmin, templogxmax, miny, maxy)
+            DrawReflectionLines(miny, maxy)
         End If
 
     End Sub

@@ -34,7 +34,7 @@ Partial Public Class DoubleLogChartControl
     ''' </summary>
     Private Sub resetChartLegend()
         ' Legend text is drawn at 7 points in the current font family.
-        Legend.Font = New Font(CurrentFamily, 7)
+        Legend.Font = New Font(Me.Font.FontFamily, 7)
 
         If LineSetList IsNot Nothing AndAlso LineSetList.Count >= 0 Then
             setDoubleLogLegends()
@@ -46,14 +46,14 @@ Partial Public Class DoubleLogChartControl
 
             ' The second line set, when present, drives the shot fit and site legends, and they
             ' are forced visible.
-            Dim shotCurve As AttenuationLine = LineSetList(1).DefaultCurve
+            Dim shotCurve As AttenuationCurve = LineSetList(1).DefaultCurve
 
             Dim k, b, f As Double
             k = shotCurve.KValue
             b = shotCurve.BValue
             f = shotCurve.FreeFace
 
-            Dim sts As Series = ShotFitSeries
+            Dim sts As Series = AltFitSeries
             Dim scs As Series = ShotSiteSeries
 
             SetFitSeriesLegend(k, b, f, sts, scs, True, shotCurve.SDBoreholeWall)
@@ -67,13 +67,13 @@ Partial Public Class DoubleLogChartControl
         End If
 
         Dim firstSet As AttenuationReflectionLine = LineSetList(0)
-        Dim firstShot As AttenuationLine = firstSet.DefaultCurve
+        Dim firstShot As AttenuationCurve = firstSet.DefaultCurve
 
         ' A first set tagged "Primary Objects" writes into the shot series rather than FitSeries
         ' and FitIntersectSeries.
         If firstSet.NameTag = "Primary Objects" Then
             SetFitSeriesLegend(firstShot.KValue, firstShot.BValue, firstShot.FreeFace,
-                               ShotFitSeries, ShotSiteSeries, False, firstShot.SDBoreholeWall)
+                               AltFitSeries, ShotSiteSeries, False, firstShot.SDBoreholeWall)
         Else
             SetFitSeriesLegend(firstShot.KValue, firstShot.BValue, firstShot.FreeFace, FitSeries, FitIntersectSeries, False,
                            firstShot.SDBoreholeWall)
@@ -83,9 +83,9 @@ Partial Public Class DoubleLogChartControl
         SetStrengthLegend(firstShot.FreeFace, pFreeFaceLegend, FreeFaceSeries)
 
         SetStrengthLagendWithIntersect(Me.StaticTensileStrength, STSSeries, firstSet.STSIntersect, Me.pstsLegend)
-        SetStrengthLagendWithIntersect(Me.StaticCompressiveStrength, SCSSeries, firstSet.SCSIntersect, Me.pscsLegend)
-        SetStrengthLagendWithIntersect(Me.DynamicTensileStrength, DTSSeries, firstSet.DTSIntersect, Me.pdtsLegend)
-        SetStrengthLagendWithIntersect(Me.DynamicCompressiveStrength, DCSSeries, firstSet.DCSIntersect, Me.pdcsLegend)
+        SetStrengthLagendWithIntersect(Me.StaticCompressiveStrength, NamedSeries2, firstSet.SCSIntersect, Me.pscsLegend)
+        SetStrengthLagendWithIntersect(Me.DynamicTensileStrength, NamedSeries3, firstSet.DTSIntersect, Me.pdtsLegend)
+        SetStrengthLagendWithIntersect(Me.DynamicCompressiveStrength, NamedSeries1, firstSet.DCSIntersect, Me.pdcsLegend)
     End Sub
 
     ''' <summary>
@@ -101,23 +101,23 @@ Partial Public Class DoubleLogChartControl
 
         ' Each Show flag is matched to its series by reference, so the series passed in must be
         ' the control's own series object.
-        If ShowSCS = False AndAlso stsSeries Is SCSSeries Then
+        If ShowSCS = False AndAlso stsSeries Is NamedSeries2 Then
             stsSeries.IsVisibleInLegend = False
             Exit Sub
         End If
 
-        If ShowSTS = False AndAlso stsSeries Is STSSeries Then
+        If ShowSTS = False AndAlso stsSeries Is Me.StsSeries Then
             stsSeries.IsVisibleInLegend = False
             Exit Sub
         End If
 
-        If ShowDCS = False AndAlso stsSeries Is DCSSeries Then
+        If ShowDCS = False AndAlso stsSeries Is NamedSeries1 Then
             stsSeries.IsVisibleInLegend = False
             Exit Sub
 
         End If
 
-        If ShowDTS = False AndAlso stsSeries Is DTSSeries Then
+        If ShowDTS = False AndAlso stsSeries Is NamedSeries3 Then
             stsSeries.IsVisibleInLegend = False
             Exit Sub
         End If
@@ -125,14 +125,14 @@ Partial Public Class DoubleLogChartControl
         ' A strength of zero or below hides its legend entry.
         If Strength > 0 Then
             'Now Redo legend
-            Dim strStrength As String = Strength.FormatDecimal(CurrentStrengthConverter, False, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+            Dim strStrength As String = Strength.FormatDecimal(CurrentYAxisConverter, False, DisplayedDigits, DisplayTrailingZeros, True, " "c)
 
             ' The intersect is converted to display units only when base units are off.
             If DisplayBaseUnits = False Then
                 intersectSD = CurrentSDConverter.ConvertFromBase(intersectSD)
             End If
 
-            Dim strIntersect As String = intersectSD.FormatDecimal(SDUnitConverter, DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+            Dim strIntersect As String = intersectSD.FormatDecimal(CurrentSDConverter, DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
 
             stsSeries.LegendText = String.Format("Best Fit = {0}{1} @ {2}{3}{4}", {strLegend, vbTab, lbl_Strength, strStrength, vbTab, lbl_SD, strIntersect, vbTab})
             stsSeries.IsVisibleInLegend = True
@@ -173,7 +173,7 @@ Partial Public Class DoubleLogChartControl
         If k > 0 AndAlso b > 0 AndAlso sd > 0 Then 'I mean if a projection can be made
             ' Stress follows k * sd^-b. For example, k = 1000, b = 2 and sd = 10 give 1000 * 10^-2
             ' = 10.
-            Dim STStrength As String = (k * sd ^ -b).FormatDecimal(CurrentStrengthConverter, False, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+            Dim STStrength As String = (k * sd ^ -b).FormatDecimal(CurrentYAxisConverter, False, DisplayedDigits, DisplayTrailingZeros, True, " "c)
             Dim intersectSD As String = b.FormatDecimal(DisplayedDigits, DisplayTrailingZeros)
 
             sts.LegendText = String.Format("Best Fit = {0}{1} @ {2}{3}{4}", {pvaLegend, vbTab, lbl_K, STStrength, vbTab, lbl_B, intersectSD, vbTab})
@@ -182,7 +182,7 @@ Partial Public Class DoubleLogChartControl
             ' With the same k = 1000 and b = 2, a free face at f = 20 gives 1000 * 20^-2 = 2.5.
             ' The FIT legend is left as it was when f is zero or below.
             If f > 0 Then
-                Dim sisStrength As String = (k * f ^ -b).FormatDecimal(CurrentStrengthConverter, False, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+                Dim sisStrength As String = (k * f ^ -b).FormatDecimal(CurrentYAxisConverter, False, DisplayedDigits, DisplayTrailingZeros, True, " "c)
                 Dim intersectSD2 As String = f.FormatDecimal(CurrentSDConverter, DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
                 scs.LegendText = String.Format("FIT = {0}{1} @ {2}{3}{4}", {pvbLegend, vbTab, lbl_FitStrength, sisStrength, vbTab, lbl_FitSD, lbl_SD, intersectSD2, vbTab})
                 scs.IsVisibleInLegend = True
@@ -201,18 +201,18 @@ Partial Public Class DoubleLogChartControl
             in_b = b.FormatDecimal(DisplayedDigits, DisplayTrailingZeros)
 
             'Log-log space
-            in_k = k.FormatDecimal(CurrentStrengthConverter, DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+            in_k = k.FormatDecimal(CurrentYAxisConverter, DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
 
             ' Matching FitSeries by reference picks the legend label. Any other series passed in
-            ' ends up updating ShotFitSeries.
+            ' ends up updating AltFitSeries.
             If sts Is FitSeries Then
                 FitSeries.LegendText = String.Format("Best Fit = {0}{1} @ {2}{3}{4}", {pvaLegend, vbTab, lbl_K, in_k, vbTab, lbl_B, in_b, vbTab})
                 FitSeries.IsVisibleInLegend = True
                 Exit Sub
             End If
 
-            ShotFitSeries.LegendText = String.Format("Best Fit = {0}{1} @ {2}{3}{4}", {pvaBwLegend, vbTab, lbl_K, in_k, vbTab, lbl_B, in_b, vbTab})
-            ShotFitSeries.IsVisibleInLegend = True
+            AltFitSeries.LegendText = String.Format("Best Fit = {0}{1} @ {2}{3}{4}", {pvaBwLegend, vbTab, lbl_K, in_k, vbTab, lbl_B, in_b, vbTab})
+            AltFitSeries.IsVisibleInLegend = True
         End If
 
     End Sub
@@ -265,8 +265,8 @@ Partial Public Class DoubleLogChartControl
                         tmpmin = Math.Min(tmpmin, pt.Y)
                         TmpMax = Math.Max(TmpMax, pt.Y)
                     Else
-                        tmpmin = Math.Min(tmpmin, CurrentStrengthConverter.ConvertFromBase(pt.Y))
-                        TmpMax = Math.Max(TmpMax, CurrentStrengthConverter.ConvertFromBase(pt.Y))
+                        tmpmin = Math.Min(tmpmin, CurrentYAxisConverter.ConvertFromBase(pt.Y))
+                        TmpMax = Math.Max(TmpMax, CurrentYAxisConverter.ConvertFromBase(pt.Y))
                     End If
                 Next
             End If
@@ -282,8 +282,8 @@ Partial Public Class DoubleLogChartControl
                 Dim Max_Y_Value_At_X As Double = lineSet.DefaultCurve.getPaStressAt(XmaxVlaue)
                 Dim Min_Y_Value_At_X As Double = lineSet.DefaultCurve.getPaStressAt(fitSD)
 
-                Dim i_LogliKMin As Double = CurrentStrengthConverter.ConvertFromBase(Max_Y_Value_At_X)
-                Dim i_LogliKMax As Double = CurrentStrengthConverter.ConvertFromBase(Min_Y_Value_At_X)
+                Dim i_LogliKMin As Double = CurrentYAxisConverter.ConvertFromBase(Max_Y_Value_At_X)
+                Dim i_LogliKMax As Double = CurrentYAxisConverter.ConvertFromBase(Min_Y_Value_At_X)
 
                 tmpmin = Math.Min(i_LogliKMin, tmpmin)
                 TmpMax = Math.Max(i_LogliKMax, TmpMax)

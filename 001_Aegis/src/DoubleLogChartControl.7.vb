@@ -171,7 +171,7 @@ Partial Public Class DoubleLogChartControl
         'Get x-axis from the default curve of the first line set
         Dim boreholeWall As Double = LineSetList.First.DefaultCurve.SDBoreholeWall
         If Not DisplayBaseUnits Then 'Model-Base to Display-Base
-            boreholeWall = _sdConverter.ConvertFromBase(LineSetList.First.DefaultCurve.SDBoreholeWall)
+            boreholeWall = CurrentSDConverter.ConvertFromBase(LineSetList.First.DefaultCurve.SDBoreholeWall)
         End If
         Math.Log10(boreholeWall)
         Math.Log10(XMin)
@@ -179,7 +179,7 @@ Partial Public Class DoubleLogChartControl
         axisMin = Chart1.ChartAreas(0).AxisX.Minimum
         ' Rounds the free face up to a whole decade, so 35 gives 100. A non-positive free face
         ' falls back to 10.
-        axisMax = If(LineSetList.First.DefaultCurve.FreeFace > 0.0, Math.Pow(10, Math.Ceiling(Math.Log10(If(DisplayBaseUnits, LineSetList.First.DefaultCurve.FreeFace, _sdConverter.ConvertFromBase(LineSetList.First.DefaultCurve.FreeFace))))), 10.0)
+        axisMax = If(LineSetList.First.DefaultCurve.FreeFace > 0.0, Math.Pow(10, Math.Ceiling(Math.Log10(If(DisplayBaseUnits, LineSetList.First.DefaultCurve.FreeFace, CurrentSDConverter.ConvertFromBase(LineSetList.First.DefaultCurve.FreeFace))))), 10.0)
         Chart1.ChartAreas(0).AxisX.Maximum = axisMax
 
         If boreholeWall > 0.0 Then
@@ -223,24 +223,24 @@ Partial Public Class DoubleLogChartControl
         If CanBeReflected Then
             ClearStrengthLines()
             If ShowDCS Then
-                DrawStrengthLine(_dynamicCompressiveLine, DynamicCompressiveStrength, axisMin, axisMax)
+                addVisibleHorizontalLineAtValue(NamedSeries1, DynamicCompressiveStrength, axisMin, axisMax)
             End If
             If ShowSCS Then
-                DrawStrengthLine(_staticCompressiveLine, StaticCompressiveStrength, axisMin, axisMax)
+                addVisibleHorizontalLineAtValue(NamedSeries2, StaticCompressiveStrength, axisMin, axisMax)
             End If
             If ShowSTS Then
-                DrawStrengthLine(_staticTensileLine, StaticTensileStrength, axisMin, axisMax)
+                addVisibleHorizontalLineAtValue(STSSeries, StaticTensileStrength, axisMin, axisMax)
             End If
             If ShowDTS Then
-                DrawStrengthLine(_dynamicTensileLine, DynamicTensileStrength, axisMin, axisMax)
+                addVisibleHorizontalLineAtValue(NamedSeries3, DynamicTensileStrength, axisMin, axisMax)
             End If
 
             ' Boundary lines are drawn only for positive distances.
             If LineSetList.Count > 0 AndAlso LineSetList.First.DefaultCurve.SDBoreholeWall > 0.0 Then
-                DrawBoundaryLine(_boreholeWallLine, LineSetList.First.DefaultCurve.SDBoreholeWall)
+                addVisibleVerticalLineAtValue(BoreholeWallSeries, LineSetList.First.DefaultCurve.SDBoreholeWall)
             End If
             If LineSetList.Count > 0 AndAlso LineSetList(0).DefaultCurve.FreeFace > 0.0 Then
-                DrawBoundaryLine(_freeFaceLine, LineSetList(0).DefaultCurve.FreeFace)
+                addVisibleVerticalLineAtValue(FreeFaceSeries, LineSetList(0).DefaultCurve.FreeFace)
             End If
         End If
     End Sub

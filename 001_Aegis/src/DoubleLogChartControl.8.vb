@@ -34,8 +34,8 @@ Partial Public Class DoubleLogChartControl
 
         If LineSetList IsNot Nothing AndAlso LineSetList.Count >= 1 Then
             For Each lineSet As AttenuationReflectionLine In LineSetList
-                Dim defaultCurve As AttenuationLine = lineSet.DefaultCurve
-                Dim reflectionCurve As AttenuationLine = lineSet.ReflectionCurve
+                Dim defaultCurve As AttenuationCurve = lineSet.DefaultCurve
+                Dim reflectionCurve As AttenuationCurve = lineSet.ReflectionCurve
 
                 If defaultCurve.KValue > 0 AndAlso defaultCurve.BValue > 0 Then
                     Dim startX As Double = minX
@@ -61,8 +61,8 @@ Partial Public Class DoubleLogChartControl
                     minX = System.Math.Min(minX, startX)
                     maxX = System.Math.Max(maxX, endX)
 
-                    Dim startStress As Double = stressConverter.ConvertFromBase(AttenuationCalculations.getPaStressAt(startX, defaultCurve.KValue, defaultCurve.BValue))
-                    Dim endStress As Double = stressConverter.ConvertFromBase(AttenuationCalculations.getPaStressAt(endX, defaultCurve.KValue, defaultCurve.BValue))
+                    Dim startStress As Double = CurrentYAxisConverter.ConvertFromBase(AttenuationStressAt(startX, defaultCurve.KValue, defaultCurve.BValue))
+                    Dim endStress As Double = CurrentYAxisConverter.ConvertFromBase(AttenuationStressAt(endX, defaultCurve.KValue, defaultCurve.BValue))
 
                     ' A curve is drawn only if its start stress is below 1e20 and its end stress
                     ' is positive.
@@ -71,7 +71,7 @@ Partial Public Class DoubleLogChartControl
                         ' Named line sets go to the alternate series, so they stay apart from the
                         ' main fit in the legend.
                         If lineSet.NameTag <> "" Then
-                            curveSeries = alternateFitSeries
+                            curveSeries = AltFitSeries
                         Else
                             curveSeries = FitSeries
                         End If
@@ -79,9 +79,9 @@ Partial Public Class DoubleLogChartControl
 
                         If defaultCurve.FreeFace > 0 AndAlso CanBeReflected Then
                             If lineSet.NameTag <> "" Then
-                                curveSeries = alternateReflectionSeries
+                                curveSeries = AltReflectedFitSeries
                             Else
-                                curveSeries = reflectionFitSeries
+                                curveSeries = ReflectedFitSeries
                             End If
                             ' The reflected curve uses the same x span as the fitted curve.
                             addSingleCurve(curveSeries, startX, endX, reflectionCurve.KValue, reflectionCurve.BValue)
@@ -105,23 +105,23 @@ Partial Public Class DoubleLogChartControl
                     If lineSet.DCSIntersect > 0 AndAlso ShowDCS Then
                         ' The third coordinate, 0 to 3, tells the four strength intersections
                         ' apart.
-                        addIntersectPoint(New Point3(lineSet.DCSIntersect, DynamicCompressiveStrength, 0), lineSet.DefaultCurve.FreeFace, lineSet.DefaultCurve.SDBoreholeWall)
+                        SetPointMarkerDisplayProperties(New Point3(lineSet.DCSIntersect, DynamicCompressiveStrength, 0), lineSet.DefaultCurve.FreeFace, lineSet.DefaultCurve.SDBoreholeWall)
                     End If
                     If lineSet.SCSIntersect > 0 AndAlso ShowSCS Then
-                        addIntersectPoint(New Point3(lineSet.SCSIntersect, StaticCompressiveStrength, 1), lineSet.DefaultCurve.FreeFace, lineSet.DefaultCurve.SDBoreholeWall)
+                        SetPointMarkerDisplayProperties(New Point3(lineSet.SCSIntersect, StaticCompressiveStrength, 1), lineSet.DefaultCurve.FreeFace, lineSet.DefaultCurve.SDBoreholeWall)
                     End If
                     If lineSet.DTSIntersect > 0 AndAlso ShowDTS Then
-                        addIntersectPoint(New Point3(lineSet.DTSIntersect, DynamicTensileStrength, 2), lineSet.DefaultCurve.FreeFace, lineSet.DefaultCurve.SDBoreholeWall)
+                        SetPointMarkerDisplayProperties(New Point3(lineSet.DTSIntersect, DynamicTensileStrength, 2), lineSet.DefaultCurve.FreeFace, lineSet.DefaultCurve.SDBoreholeWall)
                     End If
                     If lineSet.STSIntersect > 0 AndAlso ShowSTS Then
-                        addIntersectPoint(New Point3(lineSet.STSIntersect, StaticTensileStrength, 3), lineSet.DefaultCurve.FreeFace, lineSet.DefaultCurve.SDBoreholeWall)
+                        SetPointMarkerDisplayProperties(New Point3(lineSet.STSIntersect, StaticTensileStrength, 3), lineSet.DefaultCurve.FreeFace, lineSet.DefaultCurve.SDBoreholeWall)
                     End If
                 Next
             End If
         Else
             ' Excluded points are cleared only when not reflected, since that is the only path
             ' that plots them again.
-            excludedDataPointSeries.Points.Clear()
+            ExcludedDataPointSeries.Points.Clear()
             If LineSetList.Count > 0 Then
                 If Not CanBeReflected AndAlso LineSetList.First().DataPoints IsNot Nothing AndAlso LineSetList.First().DataPoints.Count > 0 Then
                     Dim maxDataX As Double = Double.NegativeInfinity
@@ -162,20 +162,20 @@ Partial Public Class DoubleLogChartControl
         If OriginalReflectionPointList IsNot Nothing AndAlso OriginalReflectionPointList.Count = 2 Then
             If IsWeightScaled Then
                 If OriginalReflectionPointList(0).Point.x > 0 AndAlso OriginalReflectionPointList(0).Point.y > 0 Then
-                    addReflectionPoint(OriginalReflectionPointList(0))
+                    SetOriginalPointDisplayProperties(OriginalReflectionPointList(0))
                 End If
             Else
                 If OriginalReflectionPointList(1).Point.x > 0 AndAlso OriginalReflectionPointList(1).Point.y > 0 Then
-                    addReflectionPoint(OriginalReflectionPointList(1))
+                    SetOriginalPointDisplayProperties(OriginalReflectionPointList(1))
                 End If
             End If
         ElseIf OriginalReflectionPointList Is Nothing Then
-            clearReflectionPoints()
+            InitializeOriginalReflectionPointSeries()
         End If
 
         If MarkerList IsNot Nothing AndAlso MarkerList.Count > 0 Then
             For Each marker As PointMarker In MarkerList
-                addMarker(marker)
+                AddPointOfInterestMarker(marker)
             Next
         End If
     End Sub
@@ -268,7 +268,7 @@ Partial Public Class DoubleLogChartControl
         ' When minX equals maxX the start is above the limit, so a positive step adds no points
         ' for an empty range.
         For x As Double = minX + offset To maxX - offset Step stepSize - offset
-            Dim y As Double = AttenuationCalculations.getPaStressAt(x, kValue, bValue)
+            Dim y As Double = AttenuationStressAt(x, kValue, bValue)
             AddPointToSeries(series, x, y)
         Next
     End Sub
@@ -278,24 +278,24 @@ Partial Public Class DoubleLogChartControl
             Return
         End If
 
-        plotPoint(point, dataPointSeries)
-        dataPointSeries.IsVisibleInLegend = True
+        AddAttenuationPointToSeries(point, DataPointSeries)
+        DataPointSeries.IsVisibleInLegend = True
         ' The legend count is rewritten on every add, so it always matches the number of plotted
         ' points.
-        dataPointSeries.LegendText = String.Format(My.Resources.UI_Strings.str_Data_Points_Count, "", dataPointSeries.Points.Count)
+        DataPointSeries.LegendText = String.Format(My.Resources.UI_Strings.str_Data_Points_Count, "", DataPointSeries.Points.Count)
 
         ' A z of 1 marks a selected point, which gets its own colour.
         If point.z = 1 Then
             ' Last() is the point plotPoint has just appended to this series.
-            dataPointSeries.Points.Last().BorderColor = SelectedPointColor
-            dataPointSeries.Points.Last().LabelForeColor = SelectedPointColor
-            dataPointSeries.Points.Last().MarkerBorderColor = SelectedPointColor
-            dataPointSeries.Points.Last().MarkerColor = SelectedPointColor
+            DataPointSeries.Points.Last().BorderColor = SelectedPointColor
+            DataPointSeries.Points.Last().LabelForeColor = SelectedPointColor
+            DataPointSeries.Points.Last().MarkerBorderColor = SelectedPointColor
+            DataPointSeries.Points.Last().MarkerColor = SelectedPointColor
         Else
-            dataPointSeries.Points.Last().BorderColor = DataPointColor
-            dataPointSeries.Points.Last().LabelForeColor = DataPointColor
-            dataPointSeries.Points.Last().MarkerBorderColor = DataPointColor
-            dataPointSeries.Points.Last().MarkerColor = DataPointColor
+            DataPointSeries.Points.Last().BorderColor = DataPointColor
+            DataPointSeries.Points.Last().LabelForeColor = DataPointColor
+            DataPointSeries.Points.Last().MarkerBorderColor = DataPointColor
+            DataPointSeries.Points.Last().MarkerColor = DataPointColor
         End If
     End Sub
 
@@ -304,10 +304,10 @@ Partial Public Class DoubleLogChartControl
             Return
         End If
 
-        plotPoint(point, excludedDataPointSeries)
-        excludedDataPointSeries.IsVisibleInLegend = True
-        excludedDataPointSeries.LegendText = String.Format(My.Resources.UI_Strings.str_Excluded_Data_Points_Count, "", excludedDataPointSeries.Points.Count)
-        excludedDataPointSeries.Points.Last().MarkerColor = ExcludedDataPointColor
+        AddAttenuationPointToSeries(point, ExcludedDataPointSeries)
+        ExcludedDataPointSeries.IsVisibleInLegend = True
+        ExcludedDataPointSeries.LegendText = String.Format(My.Resources.UI_Strings.str_Excluded_Data_Points_Count, "", ExcludedDataPointSeries.Points.Count)
+        ExcludedDataPointSeries.Points.Last().MarkerColor = ExcludedDataPointColor
     End Sub
 
 #End Region

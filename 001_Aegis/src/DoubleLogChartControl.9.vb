@@ -54,25 +54,25 @@ Partial Public Class DoubleLogChartControl
 
         ' The styling below acts on Points.Last, so it relies on this call having just
         ' appended the point.
-        AddAttenuationPointToSeries(pointOfInterest, MarkerPointsSeries)
+        AddAttenuationPointToSeries(pointOfInterest, FitIntersectSeries)
 
         If pointOfInterest.z = 0 Then
-            lineColor = Me.OriginalPointsLineStyle.Color
-            MarkerPointsSeries.Points.Last.MarkerSize = CInt(Me.OriginalPointsLineStyle.Thickness) + 5
+            lineColor = LineStyleDCSSeries.Color
+            FitIntersectSeries.Points.Last.MarkerSize = CInt(LineStyleDCSSeries.Thickness) + 5
         ElseIf pointOfInterest.z = 1 Then
-            lineColor = Me.IndividualSeriesLineStyle.Color
-            MarkerPointsSeries.Points.Last.MarkerSize = CInt(IndividualSeriesLineStyle.Thickness) + 5
+            lineColor = LineStyleSCSSeries.Color
+            FitIntersectSeries.Points.Last.MarkerSize = CInt(LineStyleSCSSeries.Thickness) + 5
         ElseIf pointOfInterest.z = 2 Then
-            lineColor = Me.AverageReflectionSeriesLineStyle.Color
-            MarkerPointsSeries.Points.Last.MarkerSize = CInt(AverageReflectionSeriesLineStyle.Thickness) + 5
+            lineColor = LineStyleDTSSeries.Color
+            FitIntersectSeries.Points.Last.MarkerSize = CInt(LineStyleDTSSeries.Thickness) + 5
         Else
-            lineColor = Me.FitSeriesLineStyle.Color
-            MarkerPointsSeries.Points.Last.MarkerSize = CInt(FitSeriesLineStyle.Thickness) + 5
+            lineColor = LineStyleSTSSeries.Color
+            FitIntersectSeries.Points.Last.MarkerSize = CInt(LineStyleSTSSeries.Thickness) + 5
         End If
-        MarkerPointsSeries.Points.Last.MarkerStyle = MarkerStyle.Square
+        FitIntersectSeries.Points.Last.MarkerStyle = MarkerStyle.Square
 
-        MarkerPointsSeries.Points.Last.MarkerBorderColor = lineColor
-        MarkerPointsSeries.Points.Last.MarkerColor = lineColor
+        FitIntersectSeries.Points.Last.MarkerBorderColor = lineColor
+        FitIntersectSeries.Points.Last.MarkerColor = lineColor
 
     End Sub
 
@@ -129,22 +129,22 @@ Partial Public Class DoubleLogChartControl
         ' AddPointToSeries has already used the base y, so moving this conversion above that
         ' call would convert the plotted value twice.
         Dim xValue As Double = CurrentSDConverter.ConvertFromBase(pointOfInterest.Point.x)
-        yValue = PPVConverter.ConvertFromBase(yValue)
+        yValue = CurrentVelocityConverter.ConvertFromBase(yValue)
 
         ' x uses DisplayBaseUnits while the other texts use the opposite flag, so the legend
         ' shows each value in both unit systems.
         x = DoubleExtensions.FormatDecimalForDoubleLogChart(xValue, CurrentSDConverter, DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
-        y = DoubleExtensions.FormatDecimalForDoubleLogChart(yValue, DirectCast(YAxisConverter, UnitConverter), Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
-        xOtherUnit = DoubleExtensions.FormatDecimalForDoubleLogChart(xValue, DistanceConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
-        DoubleExtensions.FormatDecimalForDoubleLogChart(yValue, PressureConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+        y = DoubleExtensions.FormatDecimalForDoubleLogChart(yValue, DirectCast(CurrentYAxisConverter, UnitConverter), Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+        xOtherUnit = DoubleExtensions.FormatDecimalForDoubleLogChart(xValue, ScaledDistanceConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+        DoubleExtensions.FormatDecimalForDoubleLogChart(yValue, CurrentPressureConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
 
         ' The pressure text is derived from the display y. In base mode it converts feet to
         ' psi; otherwise the y is first taken back to base and then converted from ppv to
         ' feet.
         If DisplayBaseUnits Then
-            yPressure = DoubleExtensions.FormatDecimalForDoubleLogChart(Pressure.Convert(yValue, Pressure.unit.feet, Pressure.unit.psi), PressureConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+            yPressure = DoubleExtensions.FormatDecimalForDoubleLogChart(Pressure.Convert(yValue, Pressure.unit.feet, Pressure.unit.psi), CurrentPressureConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
         Else
-            yPressure = DoubleExtensions.FormatDecimalForDoubleLogChart(Pressure.Convert(YAxisConverter.ConvertToBase(yValue), Pressure.unit.ppv, Pressure.unit.feet), PressureConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+            yPressure = DoubleExtensions.FormatDecimalForDoubleLogChart(Pressure.Convert(CurrentYAxisConverter.ConvertToBase(yValue), Pressure.unit.ppv, Pressure.unit.feet), CurrentPressureConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
         End If
 
         OriginalReflectionPointSeries.LegendText = String.Format("<{0}:  <{1}: {2}{3}>    {4}{5}: {6}{7}>   {8}>",
@@ -180,7 +180,7 @@ Partial Public Class DoubleLogChartControl
         If String.Compare(pointOfInterest.SeriesName, "Fit") = 0 Then
             pointColor = FitSeries.Color
         ElseIf String.Compare(pointOfInterest.SeriesName, "Average Fit") = 0 Then
-            pointColor = AverageFitSeries.Color
+            pointColor = AltFitSeries.Color
         Else
             pointColor = Color.CornflowerBlue
         End If
@@ -194,9 +194,9 @@ Partial Public Class DoubleLogChartControl
         End If
 
         pointName = String.Empty
-        ' Only markers on FitSeries or AverageFitSeries get a point label. Other markers keep
+        ' Only markers on FitSeries or AltFitSeries get a point label. Other markers keep
         ' an empty label and an empty legend caption.
-        If pointOfInterest.SeriesName = FitSeries.Name OrElse pointOfInterest.SeriesName = AverageFitSeries.Name Then
+        If pointOfInterest.SeriesName = FitSeries.Name OrElse pointOfInterest.SeriesName = AltFitSeries.Name Then
             pointName = String.Format(My.Resources.UI_Strings.str_Marker, pointOfInterest.Name)
         End If
 
@@ -208,16 +208,16 @@ Partial Public Class DoubleLogChartControl
         PointsOfInterestSeries.Points.Last.MarkerColor = pointColor
 
         Dim xValue As Double = CurrentSDConverter.ConvertFromBase(pointOfInterest.Point.x)
-        yValue = PPVConverter.ConvertFromBase(yValue)
+        yValue = CurrentVelocityConverter.ConvertFromBase(yValue)
 
         x = DoubleExtensions.FormatDecimalForDoubleLogChart(xValue, CurrentSDConverter, DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
-        y = DoubleExtensions.FormatDecimalForDoubleLogChart(yValue, DirectCast(YAxisConverter, UnitConverter), Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
-        xOtherUnit = DoubleExtensions.FormatDecimalForDoubleLogChart(xValue, DistanceConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
-        DoubleExtensions.FormatDecimalForDoubleLogChart(yValue, PressureConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+        y = DoubleExtensions.FormatDecimalForDoubleLogChart(yValue, DirectCast(CurrentYAxisConverter, UnitConverter), Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+        xOtherUnit = DoubleExtensions.FormatDecimalForDoubleLogChart(xValue, ScaledDistanceConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+        DoubleExtensions.FormatDecimalForDoubleLogChart(yValue, CurrentPressureConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
         If DisplayBaseUnits Then
-            yPressure = DoubleExtensions.FormatDecimalForDoubleLogChart(Pressure.Convert(yValue, Pressure.unit.feet, Pressure.unit.psi), PressureConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+            yPressure = DoubleExtensions.FormatDecimalForDoubleLogChart(Pressure.Convert(yValue, Pressure.unit.feet, Pressure.unit.psi), CurrentPressureConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
         Else
-            yPressure = DoubleExtensions.FormatDecimalForDoubleLogChart(Pressure.Convert(YAxisConverter.ConvertToBase(yValue), Pressure.unit.ppv, Pressure.unit.feet), PressureConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+            yPressure = DoubleExtensions.FormatDecimalForDoubleLogChart(Pressure.Convert(CurrentYAxisConverter.ConvertToBase(yValue), Pressure.unit.ppv, Pressure.unit.feet), CurrentPressureConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
         End If
 
         legendText = String.Format("<{0}:  <{1}: {2}{3}>    {4}{5}: {6}{7}>   {8}>",
@@ -251,7 +251,7 @@ Partial Public Class DoubleLogChartControl
             Return False
         End If
 
-        Series.Points.AddXY(CurrentSDConverter.ConvertFromBase(x), PPVConverter.ConvertFromBase(y))
+        Series.Points.AddXY(CurrentSDConverter.ConvertFromBase(x), CurrentVelocityConverter.ConvertFromBase(y))
         Return True
     End Function
 
@@ -273,15 +273,15 @@ Partial Public Class DoubleLogChartControl
             Return
         End If
 
-        s.Points.AddXY(CurrentSDConverter.ConvertFromBase(p.x), PPVConverter.ConvertFromBase(p.y))
+        s.Points.AddXY(CurrentSDConverter.ConvertFromBase(p.x), CurrentVelocityConverter.ConvertFromBase(p.y))
     End Sub
 
     Private Sub ClearAttenuationWindowSeries()
 
-        AttenuationWindowStartSeries.Points.Clear()
-        AttenuationWindowEndSeries.Points.Clear()
-        AttenuationWindowFitSeries.Points.Clear()
-        AttenuationWindowPointsSeries.Points.Clear()
+        BoreholeWallSeries.Points.Clear()
+        FreeFaceSeries.Points.Clear()
+        FitSeries.Points.Clear()
+        DataPointSeries.Points.Clear()
     End Sub
 
     Private Function GetTargetUnit(converter As UnitConverter) As String
@@ -302,13 +302,13 @@ Partial Public Class DoubleLogChartControl
 
         ' Reflection lines are emptied before the axis intervals and plot are recomputed, so
         ' neither is based on them.
-        CalculatedReflectionLines.Clear()
+        m_lstLineSetList.Clear()
 
         Dim unusedOutVar1 As Double = 0
         Dim unusedOutVar2 As Double = 0
         Dim unusedOutVar3 As Double = 0
         Dim unusedOutVar4 As Double = 0
-        GetChartBottomAxisIntervals(unusedOutVar1, unusedOutVar2, unusedOutVar3, unusedOutVar4)
+        calculateAndSetAxisBoundaries(unusedOutVar1, unusedOutVar2, unusedOutVar3, unusedOutVar4)
 
         UpdatePlot()
         UpdatePlot()
@@ -347,33 +347,33 @@ Partial Public Class DoubleLogChartControl
             Return
         End If
 
-        IndividualReflectionSeries.Points.Clear()
+        ReflectedFitSeries.Points.Clear()
         ' Series are also hidden from the legend so that empty series show no entry.
-        IndividualReflectionSeries.IsVisibleInLegend = False
-        AverageReflectionSeries.Points.Clear()
-        AverageReflectionSeries.IsVisibleInLegend = False
+        ReflectedFitSeries.IsVisibleInLegend = False
+        AltReflectedFitSeries.Points.Clear()
+        AltReflectedFitSeries.IsVisibleInLegend = False
         FitSeries.Points.Clear()
         FitSeries.IsVisibleInLegend = False
-        OverallReflectionPointSeries.Points.Clear()
+        DataPointSeries.Points.Clear()
 
-        OverallReflectionPointSeries.IsVisibleInLegend = False
-        LowerLinearFitSeries.Points.Clear()
-        UpperLinearFitSeries.Points.Clear()
-        AverageFitSeries.Points.Clear()
-        AverageFitSeries.IsVisibleInLegend = False
-        OverallFitPointsSeries.Points.Clear()
-        OverallLinearFitSeries.Points.Clear()
-        OverallLinearFitSeries.IsVisibleInLegend = False
-        WindowPointsSeries.Points.Clear()
-        SoilFitSeries.Points.Clear()
+        DataPointSeries.IsVisibleInLegend = False
+        BoreholeWallSeries.Points.Clear()
+        FreeFaceSeries.Points.Clear()
+        AltFitSeries.Points.Clear()
+        AltFitSeries.IsVisibleInLegend = False
+        ExcludedDataPointSeries.Points.Clear()
+        PredictedFitSeries.Points.Clear()
+        PredictedFitSeries.IsVisibleInLegend = False
+        TrialFreeFaceSeries.Points.Clear()
+        PredictedReflectedFitSeries.Points.Clear()
 
-        SoilFitSeries.IsVisibleInLegend = False
-        BoundFitSeries.Points.Clear()
-        BoundFitSeries.IsVisibleInLegend = False
-        AttenuationSeries.Points.Clear()
-        AttenuationSeries.IsVisibleInLegend = False
-        MarkerPointsSeries.Points.Clear()
-        MarkerPointsSeries.IsVisibleInLegend = False
+        PredictedReflectedFitSeries.IsVisibleInLegend = False
+        AntiReflectedFitSeries.Points.Clear()
+        AntiReflectedFitSeries.IsVisibleInLegend = False
+        AntiAltReflectedFitSeries.Points.Clear()
+        AntiAltReflectedFitSeries.IsVisibleInLegend = False
+        FitIntersectSeries.Points.Clear()
+        FitIntersectSeries.IsVisibleInLegend = False
 
     End Sub
     Private Sub HideChartCursors()
@@ -400,7 +400,7 @@ Partial Public Class DoubleLogChartControl
         Dim pointPressureOtherUnit As String
         Dim text As String
 
-        If ProgramConfiguration.Instance.IsAllowed(FeatureID.ChartToolTips) Then
+        If Not ProgramConfiguration.Instance.IsAllowed(FeatureID.ChartToolTips) Then
             Return
         End If
 
@@ -409,7 +409,7 @@ Partial Public Class DoubleLogChartControl
             Exit Sub
         End If
 
-        If Not ToolTipIsActive Then
+        If Not IsToolTipOn Then
             Exit Sub
         End If
         ToolTip1.Active = True
@@ -428,7 +428,7 @@ Partial Public Class DoubleLogChartControl
                                                         DisplayedDigits,
                                                         DisplayTrailingZeros, True, " "c)
 
-            pointAttenuation = DoubleExtensions.FormatDecimal(y, PPVConverter, DisplayBaseUnits,
+            pointAttenuation = DoubleExtensions.FormatDecimal(y, CurrentVelocityConverter, DisplayBaseUnits,
                                                               DisplayedDigits,
                                                               DisplayTrailingZeros, True, " "c)
 
@@ -437,15 +437,15 @@ Partial Public Class DoubleLogChartControl
                                  Environment.NewLine, ToolTipPPVCaption, pointAttenuation)
             ToolTip1.SetToolTip(Chart1, text)
         Else
-            pointDepth = DoubleExtensions.FormatDecimal(x, DistanceConverter, DisplayBaseUnits,
+            pointDepth = DoubleExtensions.FormatDecimal(x, ScaledDistanceConverter, DisplayBaseUnits,
                                                         DisplayedDigits,
                                                         DisplayTrailingZeros, True, " "c)
-            pointAttenuation = DoubleExtensions.FormatDecimal(y, PressureConverter, DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+            pointAttenuation = DoubleExtensions.FormatDecimal(y, CurrentPressureConverter, DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
 
-            pointDepthOtherUnit = DoubleExtensions.FormatDecimal(x, DistanceConverter, Not DisplayBaseUnits,
+            pointDepthOtherUnit = DoubleExtensions.FormatDecimal(x, ScaledDistanceConverter, Not DisplayBaseUnits,
                                                                  DisplayedDigits,
                                                                  DisplayTrailingZeros, True, " "c)
-            pointPressureOtherUnit = DoubleExtensions.FormatDecimal(y, PressureConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
+            pointPressureOtherUnit = DoubleExtensions.FormatDecimal(y, CurrentPressureConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
 
             text = String.Format("{0}{1}{2}: {3} / {4}{5}{6}: {7} / {8}",
                                  SeriesName, Environment.NewLine, ToolTipDistanceCaption, pointDepth, pointDepthOtherUnit,

@@ -104,6 +104,14 @@ Partial Public Class DoubleLogChartControl
     Public Const TrialFreeFaceseriesName As String = "Trial Free Face"
     Public Const PointsOfInterestSeriesName As String = "Points Of Interest"
     Public Const OriginalReflectionPointSeriesName As String = "OriginalReflectionPointSeries"
+    Public Const ShotSiteSeriesName As String = "Overlay Intersects"
+    Public Const DCSSeriesName As String = "Dynamic Compressive Strength"
+    Public Const SCSSeriesName As String = "Static Compressive Strength"
+    Public Const DTSSeriesName As String = "Dynamic Tensile Strength"
+    Public Const STSSeriesName As String = "Static Tensile Strength"
+
+    ''' <summary>An axis title: the quantity, then its unit.</summary>
+    Private Const AxisTitleFormat As String = "{0} ({1})"
 
 #End Region 'Series Names
 
@@ -325,14 +333,176 @@ Partial Public Class DoubleLogChartControl
     Public Const PI_DISPLAYBASEUNITS As String = "DisplayBaseUnits"
 
     ''' <summary>
-    ''' Listeners compare the PropertyName argument with property names, so a name that does not
-    ''' match exactly updates nothing.
+    ''' The text of each chart-scaling change (MessageAppended), for a host that logs them.
     ''' </summary>
-    Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
+    Public Event MessageAppended(sender As Object, message As String)
+
+    Public Property DisplayBaseUnits As Boolean Implements IBaseOrTargetUnit.DisplayBaseUnits
+        Get
+            Return _DisplayBaseUnits
+        End Get
+        Set(value As Boolean)
+            If _DisplayBaseUnits = value Then Return
+            _DisplayBaseUnits = value
+            DisplayCorrectAxisUnitTitles()
+            UpdatePlot()
+            NotifyPropertyChanged(PI_DISPLAYBASEUNITS)
+        End Set
+    End Property
 
 #End Region 'Property Fields
 
 #End Region 'Fields and Properties
+
+    Public Sub New()
+        InitializeComponent()
+        ' The series names the strength lines are looked up by (NamedSeries1-3, StsSeries).
+        vsn = DCSSeriesName
+        vso = SCSSeriesName
+        vsp = DTSSeriesName
+        vsq = STSSeriesName
+        ' The designer's axis titles.
+        hyperLinkYAxis = "Y_Title"
+        hyperLinkXAxis = "X_Title"
+        m_lstLineSetList = New List(Of AttenuationReflectionLine)
+        vum = New List(Of Point3)
+        vun = New List(Of Point3)
+        ' The chart draws into these series; the designer's chart holds none of them.
+        Dim pointSeries As String() = {DataPointsSeriesName, ExcludedDataPointsSeriesName, IntersectsSeriesName, ShotSiteSeriesName, PointsOfInterestSeriesName, OriginalReflectionPointSeriesName}
+        Dim lineSeries As String() = {FitSeriesName, AltFitSeriesName, TopFitSeriesName, BottomFitSeriesName, ReflectedFitSeriesName, ExtendedReflectedFitSeriesName,
+                                      AltReflectedFitSeriesName, AltExtendedReflectedFitSeriesName, BoreholeWallSeriesName, FreeFaceseriesName, TrialFreeFaceseriesName,
+                                      DCSSeriesName, SCSSeriesName, DTSSeriesName, STSSeriesName}
+        For Each name As String In pointSeries.Concat(lineSeries)
+            If Chart1.Series.IndexOf(name) < 0 Then
+                Chart1.Series.Add(New Series(name) With {.ChartArea = Chart1.ChartAreas(0).Name, .Legend = Chart1.Legends(0).Name, .IsVisibleInLegend = False,
+                                                         .ChartType = If(pointSeries.Contains(name), SeriesChartType.Point, SeriesChartType.Line)})
+            End If
+        Next
+        ' The values the properties' DefaultValue attributes name.
+        m_dblAbsMax = 1000.0
+        m_dblAbsmin = 0.0001
+        m_dblXMin = 0.1
+        m_dblXMax = 1000.0
+        m_blnIsPointBlastType = True
+        m_blnIsWeightScaled = True
+        m_blnIsPPVShown = True
+        vva = True
+        vur = True
+        vuq = True
+        vui = True
+        vuj = True
+        vuk = True
+        vul = True
+        vuh = True
+        vvg = 3
+    End Sub
+
+    Private ReadOnly Property DataPointSeries As Series
+        Get
+            Return Chart1.Series(DataPointsSeriesName)
+        End Get
+    End Property
+
+    Private ReadOnly Property ExcludedDataPointSeries As Series
+        Get
+            Return Chart1.Series(ExcludedDataPointsSeriesName)
+        End Get
+    End Property
+
+    Private ReadOnly Property FitIntersectSeries As Series
+        Get
+            Return Chart1.Series(IntersectsSeriesName)
+        End Get
+    End Property
+
+    Private ReadOnly Property ShotSiteSeries As Series
+        Get
+            Return Chart1.Series(ShotSiteSeriesName)
+        End Get
+    End Property
+
+    Private ReadOnly Property AltFitSeries As Series
+        Get
+            Return Chart1.Series(AltFitSeriesName)
+        End Get
+    End Property
+
+    Private ReadOnly Property PredictedFitSeries As Series
+        Get
+            Return Chart1.Series(TopFitSeriesName)
+        End Get
+    End Property
+
+    Private ReadOnly Property PredictedReflectedFitSeries As Series
+        Get
+            Return Chart1.Series(BottomFitSeriesName)
+        End Get
+    End Property
+
+    Private ReadOnly Property ReflectedFitSeries As Series
+        Get
+            Return Chart1.Series(ReflectedFitSeriesName)
+        End Get
+    End Property
+
+    Private ReadOnly Property AntiReflectedFitSeries As Series
+        Get
+            Return Chart1.Series(ExtendedReflectedFitSeriesName)
+        End Get
+    End Property
+
+    Private ReadOnly Property AltReflectedFitSeries As Series
+        Get
+            Return Chart1.Series(AltReflectedFitSeriesName)
+        End Get
+    End Property
+
+    Private ReadOnly Property AntiAltReflectedFitSeries As Series
+        Get
+            Return Chart1.Series(AltExtendedReflectedFitSeriesName)
+        End Get
+    End Property
+
+    Private Sub InvokeMessageAppended(message As String)
+        RaiseEvent MessageAppended(Me, message)
+    End Sub
+
+    ''' <summary>A marker added to MarkerList is announced (MarkerAdded) and drawn.</summary>
+    Private Sub ItemAdded_Event(sender As Object, e As ExtendedBindingList(Of PointMarker).ItemEventArgs)
+        RaiseEvent MarkerAdded(Me, New MarkerAddedEventArgs(e.Item))
+        UpdatePlot()
+    End Sub
+
+    Private Sub ClearStrengthLines()
+        NamedSeries1.Points.Clear()
+        NamedSeries2.Points.Clear()
+        NamedSeries3.Points.Clear()
+        StsSeries.Points.Clear()
+    End Sub
+
+    ''' <summary>The stress (Pa) of the attenuation curve K, B at the scaled distance.</summary>
+    Private Shared Function AttenuationStressAt(scaledDistance As Double, kValue As Double, bValue As Double) As Double
+        Return New AttenuationCurve(kValue, bValue, Double.NaN, Double.NaN).getPaStressAt(scaledDistance)
+    End Function
+
+    ''' <summary>
+    ''' The data point (base units) whose plotted X lies nearest the cursor's X; Nothing for no points.
+    ''' </summary>
+    Private Function getClosestDataPointToCursor(cursor As System.Drawing.Point, points As List(Of Point3)) As Point3
+        If points Is Nothing Then Return Nothing
+        Dim closest As Point3 = Nothing
+        Dim closestDistance As Double = Double.PositiveInfinity
+        For Each p As Point3 In points
+            If p Is Nothing OrElse p.x <= 0 Then Continue For
+            Dim pixel As Double = Chart1.ChartAreas(0).AxisX.ValueToPixelPosition(System.Math.Log10(CurrentSDConverter.ConvertFromBase(p.x)))
+            Dim distance As Double = System.Math.Abs(pixel - cursor.X)
+            If distance < closestDistance Then
+                closestDistance = distance
+                closest = p
+            End If
+        Next
+        Return closest
+    End Function
 
     ''' <summary>
     ''' Keeps the debugger from stepping into this designer-maintained cleanup.

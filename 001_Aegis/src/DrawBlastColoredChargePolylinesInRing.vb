@@ -18,7 +18,7 @@ Public Class DrawBlastColoredChargePolylinesInRing
 
         Dim possible_colors As New List(Of Color)
         For Each blastItem In Blasts
-            If c.isInBlast(blastItem.Index, False) Then
+            If c.BlastId = blastItem.Index Then
                 possible_colors.Add(blastItem.Color)
             End If
         Next
@@ -26,7 +26,7 @@ Public Class DrawBlastColoredChargePolylinesInRing
         If possible_colors.Count = 1 Then
             col = possible_colors.First()
         ElseIf possible_colors.Count > 1 Then
-            Throw New Exception(Localize.LocalizeString("Disabled functionality"))
+            Throw New Exception("Disabled functionality")
         Else
             If ChargePolylinesScreenElement.UnavailableChargePolylines.ContainsKey(c) Then
                 col = Settings.UnavailableColor

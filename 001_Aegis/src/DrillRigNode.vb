@@ -9,6 +9,11 @@ Partial Public Class DrillRigNode
 
      Private _global_settings As GlobalSettings
 
+     Public Sub New(ByVal prefix As String, ByVal drill_rig As UUBase.Common.Core.DrillRig, ByVal globalSettings As GlobalSettings)
+        MyBase.New(prefix, drill_rig)
+        _global_settings = globalSettings
+     End Sub
+
      ''' <summary>
      ''' Each command string serves as both the action key and its menu text.
      ''' </summary>
@@ -39,15 +44,15 @@ Partial Public Class DrillRigNode
            ' share the Help group; bit diameters has no image of its own.
            Return New List(Of ISupportsActions.Action) From {
                           New ISupportsActions.Action(ADD_TO_DATABASE_COMMAND, ADD_TO_DATABASE_COMMAND,
-                                                     False, My.Resources.drill_database_add_16x16.GetMenuImage(AllowEdit), AllowEdit),
+                                                     False, My.Resources.drill_database_add_16x16.GetMenuImage(AllowEdit), AllowEdit, False),
                                New ISupportsActions.Action(VIEW_ROTATION_CONVENTION_COMMAND, VIEW_ROTATION_CONVENTION_COMMAND,
-                                                         False, My.Resources.rotation_convention_16x16, True) With {.GroupName = My.Resources.str_Help},
+                                                         False, My.Resources.rotation_convention_16x16, True, False) With {.GroupName = My.Resources.UI_Strings.str_Help},
                                New ISupportsActions.Action(VIEW_DUMP_CONVENTION_COMMAND, VIEW_DUMP_CONVENTION_COMMAND,
-                                                             False, My.Resources.dump_convention2_16x16, True) With {.GroupName = My.Resources.str_Help},
+                                                             False, My.Resources.dump_convention2_16x16, True, False) With {.GroupName = My.Resources.UI_Strings.str_Help},
                             New ISupportsActions.Action(BIT_DIAMETERS_COMMAND, BIT_DIAMETERS_COMMAND,
-                                                     False, DirectCast(Nothing, Image).GetMenuImage(AllowEdit), AllowEdit) With {.GroupName = My.Resources.str_Help},
+                                                     False, BitmapExtensions.GetMenuImage(Nothing, AllowEdit), AllowEdit, False) With {.GroupName = My.Resources.UI_Strings.str_Help},
                                 New ISupportsActions.Action(VIEW_PROPERTIES_COMMAND, VIEW_PROPERTIES_COMMAND,
-                                                         False, My.Resources.info_16x16, True)
+                                                         False, My.Resources.info_16x16, True, False)
                                                          }
         End Get
      End Property

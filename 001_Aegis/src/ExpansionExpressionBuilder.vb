@@ -29,6 +29,24 @@ Partial Public Class ExpansionExpressionBuilder
         Me.New(globalSettings, Nothing)
     End Sub
 
+    ''' <summary>
+    ''' The builder for the ring's holes; with a hole table, OK can append the expression as a
+    ''' column of that table.
+    ''' </summary>
+    Public Sub New(ByVal globalSettings As GlobalSettings, ByVal ringEntity As RingEntity, ByVal holeTableItem As HoleTableItem)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _ringEntity = ringEntity
+        _holeTableItem = holeTableItem
+        _Points = New List(Of Point2)()
+        _ExpansionFactorVariables = New List(Of Double) From {0, 0, 0}
+        _newFile = New ExpressionBuilderFile(String.Empty)
+        InitializeGrids()
+        LoadFileList()
+        CreateNewFile()
+        AddHandler FormClosing, AddressOf ExpressionBuilderForm_FormClosing
+    End Sub
+
     Private Sub InitializeGrids()
 
         With InputGrid
@@ -749,9 +767,14 @@ Partial Public Class ExpansionExpressionBuilder
         Private _name As String
         Private _fullPath As String
 
+        Public Sub New(ByVal fullPath As String)
+            _fullPath = fullPath
+            _name = Path.GetFileName(fullPath)
+        End Sub
+
         Public ReadOnly Property FileName As String
             Get
-                Return _fullPath.Substring(_fullPath.LastIndexOf("") + 1)
+                Return Path.GetFileName(_fullPath)
             End Get
         End Property
 

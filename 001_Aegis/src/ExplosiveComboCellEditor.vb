@@ -7,6 +7,10 @@ Imports Aegis.My.Resources.Localization
 Imports UUBase.Common.Core
 
 Public Class ExplosiveComboCellEditorItem
+    Public Sub New(explosive As Explosive)
+        _ExplosiveFacade = New ExplosiveComboCellEditorExplosiveFacade(explosive)
+    End Sub
+
     Public ReadOnly Property ExplosiveFacade As ExplosiveComboCellEditorExplosiveFacade
     Public Const PI_EXPLOSIVE_FACADE = "ExplosiveFacade"
     Public Const PI_NAME = "Name"

@@ -82,7 +82,7 @@ Partial Public Class ExplosiveTable_DEPRECATED
             Dim ex = explosiveUse.Key
             thisRow = New String(_headers.Count - 1) {}
             For columnIndex = 0 To _headers.Count - 1
-                thisRow(columnIndex) = UI_Strings.str_BlankCell
+                thisRow(columnIndex) = My.Resources.UI_Strings.str_BlankCell
             Next
             rows.Add(thisRow)
         Next
@@ -91,7 +91,7 @@ Partial Public Class ExplosiveTable_DEPRECATED
         If _showTotals Then
             Dim total As String() = New String(_headers.Count - 1) {}
             For rp = 0 To _headers.Count - 1
-                total(rp) = UI_Strings.str_BlankCell
+                total(rp) = My.Resources.UI_Strings.str_BlankCell
             Next
             rows.Add(total)
         End If

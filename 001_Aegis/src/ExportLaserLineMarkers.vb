@@ -111,11 +111,11 @@ Partial Public Class ExportLaserLineMarkersToDXF
 
         Dim list_ring_markers As List(Of RingMarker)
 
-        Dim list_polylines As List(Of Polyline)
+        Dim list_polylines As List(Of UU_IO.DXF.Geometry.Polyline)
         Dim counter As Integer
         If Me._LaserLines Is Nothing OrElse Me._LaserLines.Count = 0 Then Exit Sub
         list_ring_markers = Me._LaserLines.Cast(Of RingMarker).ToList
-        list_polylines = New List(Of Polyline)
+        list_polylines = New List(Of UU_IO.DXF.Geometry.Polyline)
         ' This is one less than the marker count, so the check below is true only once every
         ' marker has been converted.
         Dim marker_count As Integer = list_ring_markers.Count - 1
@@ -138,7 +138,7 @@ Partial Public Class ExportLaserLineMarkersToDXF
             If Me._use_unique_name = True Then
                 text = ""
             End If
-            Dim new_poly As Polyline = New Polyline(text, new_point_list, False)
+            Dim new_poly As UU_IO.DXF.Geometry.Polyline = New UU_IO.DXF.Geometry.Polyline(text, new_point_list, False)
             list_polylines.Add(new_poly)
 
             counter += 1

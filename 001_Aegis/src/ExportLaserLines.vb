@@ -24,9 +24,9 @@ Public Class ExportLaserLines
     Private _validfileextensions As ProjectConstants.SupportedExtensions
 
     Private Sub SetUpControls(FileName As String)
-        Me.dui_LaserOffsetHorizontal.Initialize(New LengthConverter(1), 1, 3, ActiveProject.Metric, 3)
-        Me.dui_LaserOffsetVertical.Initialize(New LengthConverter(1), 1, 3, ActiveProject.Metric, 3)
-        Me.dui_DumpRingPivotDistance.Initialize(New LengthConverter(1), 1, 3, ActiveProject.Metric, 3)
+        ControlExtensions.Initialize(Me.dui_LaserOffsetHorizontal, New LengthConverter(1), 1, 3, ActiveProject.Metric, 3)
+        ControlExtensions.Initialize(Me.dui_LaserOffsetVertical, New LengthConverter(1), 1, 3, ActiveProject.Metric, 3)
+        ControlExtensions.Initialize(Me.dui_DumpRingPivotDistance, New LengthConverter(1), 1, 3, ActiveProject.Metric, 3)
 
         m_ExportLaserLinesController = New ExportLaserLinesController(FileName)
         ' The bindings are created before the saved values are loaded. Those values are written to

@@ -41,6 +41,13 @@ Public Class ExportLinesForm
         _polylines = polys
     End Sub
 
+    ''' <summary>The export form of the project's line features, under the program's settings.</summary>
+    Public Sub New(globalSettings As GlobalSettings, polys As IEnumerable(Of CADLinearPath))
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _polylines = polys
+    End Sub
+
     Private Sub FileSelectionRequested(ByVal sender As Object, ByVal e As EventArgs)
         ShowFileSelection()
     End Sub
@@ -217,14 +224,14 @@ Public Class ExportLinesForm
         End If
     End Sub
 
-    Private Function DXFPolylineListing(name As String, linePath As CADLinearPath) As Polyline
+    Private Function DXFPolylineListing(name As String, linePath As CADLinearPath) As UU_IO.DXF.Geometry.Polyline
         Dim newPoints As New List(Of Point3D)
 
         For Each pnt In linePath.points
             newPoints.Add(New Point3D(pnt.x, pnt.y, pnt.z, ""))
         Next
 
-        Dim dxfPolyline As New Polyline(name, newPoints, False)
+        Dim dxfPolyline As New UU_IO.DXF.Geometry.Polyline(name, newPoints, False)
 
         Dim paletteMap As New DXFColorPaletteMap
         ' The line colour is mapped to the nearest palette index, so exact colours are not kept.
@@ -233,8 +240,8 @@ Public Class ExportLinesForm
         Return dxfPolyline
     End Function
 
-    Private Function SuperPolylineListing(name As String, polylines As List(Of CADLinearPath)) As List(Of Polyline)
-        Dim polyListing As New List(Of Polyline)
+    Private Function SuperPolylineListing(name As String, polylines As List(Of CADLinearPath)) As List(Of UU_IO.DXF.Geometry.Polyline)
+        Dim polyListing As New List(Of UU_IO.DXF.Geometry.Polyline)
 
         For Each linePath In polylines
             ' Every polyline gets the same name.

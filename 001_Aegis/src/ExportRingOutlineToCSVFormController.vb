@@ -186,15 +186,15 @@ Public Class ExportRingOutlineToCSVFormController
   ''' </summary>
   Private Sub UpdateErrorMesage()
     ' Perform some verification on the settings above
-    Dim isFilenameVerified = UUBase.Common.files.Paths.IsFilenameStringValid(IO.Path.GetFileNameWithoutExtension(FileName))
+    Dim isFilenameVerified = UUBase.Common.files.Paths.IsFilenameStringValid(System.IO.Path.GetFileNameWithoutExtension(FileName))
     Dim isTargetDirVerified As Boolean
 
-    isTargetDirVerified = Not String.IsNullOrWhiteSpace(FileName) AndAlso UUBase.Common.files.Paths.IsPathStringValid(IO.Path.GetDirectoryName(FileName))
+    isTargetDirVerified = Not String.IsNullOrWhiteSpace(FileName) AndAlso UUBase.Common.files.Paths.IsPathStringValid(System.IO.Path.GetDirectoryName(FileName))
 
 
     ' OrElse keeps a blank FileName away from GetDirectoryName. A bare name like "a.csv" has an
     ' empty directory, so DirectoryExists fails and reports that the path does not exist.
-    If String.IsNullOrWhiteSpace(FileName) OrElse Not My.Computer.FileSystem.DirectoryExists(IO.Path.GetDirectoryName(FileName)) Then
+    If String.IsNullOrWhiteSpace(FileName) OrElse Not My.Computer.FileSystem.DirectoryExists(System.IO.Path.GetDirectoryName(FileName)) Then
       CurrentErrorMessage = My.Resources.UI_Strings.str_File_path_does_not_exist
       Exit Sub
     ElseIf Not isFilenameVerified Then

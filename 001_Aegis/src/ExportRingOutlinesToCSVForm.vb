@@ -28,7 +28,7 @@ Public Class ExportRingOutlinesToCSVForm
 
     Public Sub SetupDoubleInputs()
         Dim _inputs = {Me.dui_collar_offset, Me.dui_toe_offset, Me.dui_left_offset, Me.dui_right_offset}
-        _inputs.Initialize(New UUBase.Common.Math.Units.LengthConverter(Aegis.Common.DistanceType.Whole), 1, 3, Controller.Metric, 3)
+        ControlExtensions.Initialize(_inputs, New UUBase.Common.Math.Units.LengthConverter(1), 1, 3, Controller.Metric, 3)
     End Sub
 
 
@@ -184,7 +184,7 @@ Public Class ExportRingOutlinesToCSVForm
         ' The controller holds the digit count. The form then applies whatever value the
         ' controller reports.
         Controller.DecreaseDecimalDigits()
-        Me.ChangeNumberOfDecimals(Controller.NumDecimalDigits)
+        ChangeNumberOfDecimals(Me, Controller.NumDecimalDigits)
     End Sub
 
     ''' <summary>
@@ -192,7 +192,7 @@ Public Class ExportRingOutlinesToCSVForm
     ''' </summary>
     Private Sub IncrementDecimalDigits_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Controller.IncreaseDecimalDigits()
-        Me.ChangeNumberOfDecimals(Controller.NumDecimalDigits)
+        ChangeNumberOfDecimals(Me, Controller.NumDecimalDigits)
     End Sub
 
     ''' <summary>
@@ -211,7 +211,7 @@ Public Class ExportRingOutlinesToCSVForm
                 ' The type test is exact, so node types derived from these two are not matched,
                 ' but their children are still searched. The CType below needs SelectableRingNode
                 ' to be a RingNode.
-                Case GetType(Global.Aegis.SelectableRingsStopesTree.RingNode), GetType(Global.Aegis.SelectableRingsStopesTree.SelectableRingNode)
+                Case GetType(Global.Aegis.SelectableRingsStopesTree.RingNode)
                     Dim trv_ringnode As SelectableRingsStopesTree.RingNode = CType(node, SelectableRingsStopesTree.RingNode)
                     If ring Is trv_ringnode.Ring Then
                         Me.SelectableRingsStopesTree2.SetNodeCheckbox(trv_ringnode, True)
@@ -242,7 +242,7 @@ Public Class ExportRingOutlinesToCSVForm
         If nodes.Count = 0 Then Return False
 
         For Each node As DevComponents.AdvTree.Node In nodes
-            If node.GetType() = GetType(Global.Aegis.SelectableRingsStopesTree.SelectableStopesNode) Then
+            If node.GetType() = GetType(Global.Aegis.SelectableRingsStopesTree.StopeNode) Then
                 Dim trv_rsnode As SelectableRingsStopesTree.StopeNode = CType(node, SelectableRingsStopesTree.StopeNode)
                 If rs Is trv_rsnode.Stope Then
                     Me.SelectableRingsStopesTree2.SetNodeCheckbox(trv_rsnode, True)

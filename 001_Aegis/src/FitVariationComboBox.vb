@@ -18,7 +18,7 @@ Partial Class FitVariationComboBox
             If value <> m_DigitsDisplay Then
                 m_DigitsDisplay = value
                 If Not Me.m_BindingList Is Nothing Then
-                    For Each fv In m_BindingList
+                    For Each fv As FitVariation In m_BindingList
                         fv.DisplayedDigits = m_DigitsDisplay
                     Next
                 End If
@@ -36,7 +36,7 @@ Partial Class FitVariationComboBox
             If Not Me.m_DisplayTrailingZeros = value Then
                 Me.m_DisplayTrailingZeros = value
                 If Not Me.m_BindingList Is Nothing Then
-                    For Each fv In m_BindingList
+                    For Each fv As FitVariation In m_BindingList
                         fv.DisplayTrailingZeros = Me.m_DisplayTrailingZeros
                     Next
                 End If

@@ -39,7 +39,7 @@ Public Class GalleryImageItem
         mDescription = description
         minX = Single.MaxValue : minY = Single.MaxValue
         maxX = Single.MinValue : maxY = Single.MinValue
-        For Each item In Me.OfType(Of IRectangularReportItem)()
+        For Each item As IRectangularReportItem In Me.OfType(Of IRectangularReportItem)()
             UpdateBoundary(item.Location)
             UpdateBoundary(item.Location + item.Size)
         Next

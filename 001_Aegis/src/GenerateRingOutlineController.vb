@@ -259,7 +259,7 @@ Public Class GenerateRingOutlineController
         For Each ringId As RingEntity In SelectedRings
             ' GroupName and the ring Id are the two format arguments, so the localized text
             ' decides how they appear in the name.
-            Dim outlineName = String.Format(L.Tx("RingEntity_DrawOutline_Outline"), GroupName, ringId.Id)
+            Dim outlineName = String.Format(My.Resources.UI_Strings.RingEntity_DrawOutline_Outline, GroupName, ringId.Id)
             Dim outline = outlineGenerator.GetRingOutline(ringId)
             ' Rings for which the generator returns Nothing are skipped, so the result can hold
             ' fewer paths than SelectedRings has rings.
@@ -275,7 +275,7 @@ Public Class GenerateRingOutlineController
     Public Function BuildRingOutlineGenerator() As RingOutlineGenerator
         ' Arguments are positional and must follow the constructor's order: left and right offsets
         ' come before collar and toe.
-        Return new RingOutlineGenerator(LeftOffset,RightOffset,CollarOffset,ToeOffset,MeasureFrom,LeftRightOffsetMode,IncludeSlot,Meshes,MeshTypeToTrace,ExtendToMesh,IntersectionLocation,LimitToStopeLimit)
+        Return new RingOutlineGenerator(LeftOffset,RightOffset,CollarOffset,ToeOffset,MeasureFrom,LeftRightOffsetMode,IncludeSlot,ExtendToMesh,Meshes,MeshTypeToTrace,IntersectionLocation,LimitToStopeLimit)
     End Function
 
     Public Sub DecreaseDecimalDigits()

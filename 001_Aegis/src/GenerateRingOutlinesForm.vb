@@ -30,6 +30,32 @@ Public Class GenerateRingOutlinesForm
     ''' This reads the current values from Controller, so a controller must be assigned before it
     ''' runs.
     ''' </summary>
+    ''' <summary>
+    ''' Outlines of the ring set's rings, traced against the project's meshes; the settings last
+    ''' kept with OK (in the settings' string map under this window's name) are restored.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, ringSet As RingSet)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        collarOffsetParam = Name & "." & NameOf(GenerateRingOutlineController.CollarOffset)
+        toeOffsetParam = Name & "." & NameOf(GenerateRingOutlineController.ToeOffset)
+        leftoffsetParam = Name & "." & NameOf(GenerateRingOutlineController.LeftOffset)
+        rightOffsetParam = Name & "." & NameOf(GenerateRingOutlineController.RightOffset)
+        includeSlotParam = Name & "." & NameOf(GenerateRingOutlineController.IncludeSlot)
+        extendtoMeshParam = Name & "." & NameOf(GenerateRingOutlineController.ExtendToMesh)
+        LimitToStope = Name & "." & NameOf(GenerateRingOutlineController.LimitToStopeLimit)
+        MeasureFromParam = Name & "." & NameOf(GenerateRingOutlineController.MeasureFrom)
+        OffsetModeParam = Name & "." & NameOf(GenerateRingOutlineController.LeftRightOffsetMode)
+        MeshTypeParam = Name & "." & NameOf(GenerateRingOutlineController.MeshTypeToTrace)
+        IntersectionLocationParam = Name & "." & NameOf(GenerateRingOutlineController.IntersectionLocation)
+        Controller = New GenerateRingOutlineController() With {
+            .Ringset = ringSet,
+            .Meshes = New AegisMeshList(globalSettings.ActiveProject.CADMeshes.OfType(Of AegisMesh)())}
+        LoadValuesFromStringMap()
+        SetupComboboxes()
+        SetupDoubleInputs()
+    End Sub
+
     Public Sub SetupComboboxes()
         cbo_hole_charge.Initialize(GetType(RingOutlineGenerator.MeasureFrom), Controller.MeasureFrom, 0)
         cbo_offset_mode.Initialize(GetType(RingOutlineGenerator.OffsetMode), Controller.LeftRightOffsetMode, 0)
@@ -69,9 +95,9 @@ Public Class GenerateRingOutlinesForm
         dui_right_offset.DataBindings.Add(New Binding(NameOf(dui_right_offset.Value), Me.Controller, NameOf(Controller.RightOffset), True, DataSourceUpdateMode.OnPropertyChanged))
 
         textbox_name.DataBindings.Clear()
-        textbox_name.DataBindings.Add(New Binding(NameOf(textbox_name.Text), Me.Controller, NameOf(Controller.Name), True, DataSourceUpdateMode.OnPropertyChanged))
+        textbox_name.DataBindings.Add(New Binding(NameOf(textbox_name.Text), Me.Controller, NameOf(Controller.GroupName), True, DataSourceUpdateMode.OnPropertyChanged))
         cb_wireframe_enable.DataBindings.Clear()
-        cb_wireframe_enable.DataBindings.Add(New Binding(NameOf(cb_wireframe_enable.Checked), Me.Controller, NameOf(Controller.IncludeWireframeMeshTrace), True, DataSourceUpdateMode.OnPropertyChanged))
+        cb_wireframe_enable.DataBindings.Add(New Binding(NameOf(cb_wireframe_enable.Checked), Me.Controller, NameOf(Controller.ExtendToMesh), True, DataSourceUpdateMode.OnPropertyChanged))
         cb_stope_limit.DataBindings.Clear()
         cb_stope_limit.DataBindings.Add(New Binding(NameOf(cb_stope_limit.Checked), Me.Controller, NameOf(Controller.LimitToStopeLimit), True, DataSourceUpdateMode.OnPropertyChanged))
     End Sub

@@ -18,6 +18,14 @@ Public Class GenericFilteringColumn(Of TableField)
 
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
+    Public Sub New()
+    End Sub
+
+    ''' <summary>A filter read back from a stream written by Write.</summary>
+    Public Sub New(ByVal inputStream As Stream)
+        Read(inputStream)
+    End Sub
+
 
     ''' <summary>
     ''' Stored by number in the binary format, so new members belong at the end. None is 0 and
@@ -96,7 +104,7 @@ Public Class GenericFilteringColumn(Of TableField)
 
     <LocalizableDisplayName("str_Column")> _
     <LocalizableDescription("str_Filter_Column_Description")> _
-    <LocalizableCategory("str_Options")> _
+    <UUBase.LocalizableCategory("str_Options")> _
        Public Overridable Property Column() As TableField
         Get
             Return _coltoFilter
@@ -112,7 +120,7 @@ Public Class GenericFilteringColumn(Of TableField)
 
     <LocalizableDisplayName("str_Secondary")> _
     <LocalizableDescription("str_Secondary_Filter_Description")> _
-  <LocalizableCategory("str_Options")> _
+  <UUBase.LocalizableCategory("str_Options")> _
     Public Overridable Property Secondary() As SecondaryFilterApplication
         Get
             Return _secFilap
@@ -132,7 +140,7 @@ Public Class GenericFilteringColumn(Of TableField)
 
     <LocalizableDisplayName("str_Primary_Value")> _
     <LocalizableDescription("str_Filter_Value_Description")> _
- <LocalizableCategory("str_Options")> _
+ <UUBase.LocalizableCategory("str_Options")> _
     Public Overridable Property PrimaryTextValue() As String
         Get
             Return _filterTextValue
@@ -148,7 +156,7 @@ Public Class GenericFilteringColumn(Of TableField)
 
     <LocalizableDisplayName("str_Primary_Value")> _
     <LocalizableDescription("str_Filter_Value_Description")> _
-   <LocalizableCategory("str_Options")> _
+   <UUBase.LocalizableCategory("str_Options")> _
     Public Overridable Property PrimaryNumberValue() As Double?
         Get
             Return _filterNumberValue
@@ -164,7 +172,7 @@ Public Class GenericFilteringColumn(Of TableField)
 
     <LocalizableDisplayName("str_Primary_Value")> _
     <LocalizableDescription("str_Filter_Value_Description")> _
-   <LocalizableCategory("str_Options")> _
+   <UUBase.LocalizableCategory("str_Options")> _
     Public Overridable Property PrimaryBooleanValue() As Boolean?
         Get
             Return _filterBooleanValue
@@ -180,7 +188,7 @@ Public Class GenericFilteringColumn(Of TableField)
 
     <LocalizableDisplayName("str_Primary_Filter")> _
  <LocalizableDescription("str_Filter_Operation_Description")> _
-  <LocalizableCategory("str_Options")> _
+  <UUBase.LocalizableCategory("str_Options")> _
     Public Overridable Property PrimaryTextFilterOperation() As TextFilterOperations
         Get
             Return _filterTextoperation
@@ -196,7 +204,7 @@ Public Class GenericFilteringColumn(Of TableField)
 
     <LocalizableDisplayName("str_Primary_Filter")> _
 <LocalizableDescription("str_Filter_Operation_Description")> _
- <LocalizableCategory("str_Options")> _
+ <UUBase.LocalizableCategory("str_Options")> _
     Public Overridable Property PrimaryNumberFilterOperation() As NumberFilterOperations
         Get
             Return _filterNumberOperation
@@ -212,7 +220,7 @@ Public Class GenericFilteringColumn(Of TableField)
 
     <LocalizableDisplayName("str_Primary_Filter")> _
     <LocalizableDescription("str_Filter_Operation_Description")> _
-   <LocalizableCategory("str_Options")> _
+   <UUBase.LocalizableCategory("str_Options")> _
     Public Overridable Property PrimaryBooleanFilterOperation() As BooleanFilterOperations
         Get
             Return _filterBooleanOperation
@@ -228,7 +236,7 @@ Public Class GenericFilteringColumn(Of TableField)
 
     <LocalizableDisplayName("str_Secondary_Value")> _
      <LocalizableDescription("str_Filter_Value_Description")> _
-<LocalizableCategory("str_Options")> _
+<UUBase.LocalizableCategory("str_Options")> _
     Public Overridable Property SecondaryTextValue() As String
         Get
             Return _filterTextSecValue
@@ -244,7 +252,7 @@ Public Class GenericFilteringColumn(Of TableField)
 
     <LocalizableDisplayName("str_Secondary_Value")> _
  <LocalizableDescription("str_Filter_Value_Description")> _
-  <LocalizableCategory("str_Options")> _
+  <UUBase.LocalizableCategory("str_Options")> _
     Public Overridable Property SecondaryNumberValue() As Double?
         Get
             Return _filterNumberSecValue
@@ -260,7 +268,7 @@ Public Class GenericFilteringColumn(Of TableField)
 
     <LocalizableDisplayName("str_Secondary_Filter")> _
     <LocalizableDescription("str_Filter_Operation_Description")> _
-   <LocalizableCategory("str_Options")> _
+   <UUBase.LocalizableCategory("str_Options")> _
     Public Overridable Property SecondaryTextFilterOperation() As TextFilterOperations
         Get
             Return _filterTextOperationSec
@@ -276,7 +284,7 @@ Public Class GenericFilteringColumn(Of TableField)
 
     <LocalizableDisplayName("str_Secondary_Filter")> _
     <LocalizableDescription("str_Filter_Operation_Description")> _
-   <LocalizableCategory("str_Options")> _
+   <UUBase.LocalizableCategory("str_Options")> _
     Public Overridable Property SecondaryNumberFilterOperation() As NumberFilterOperations
         Get
             Return _filterNumberOperationSec
@@ -385,9 +393,9 @@ Public Class GenericFilteringColumn(Of TableField)
         ' Not disposed for the same reason: disposing the writer would close outputStream.
         Dim w As BinaryWriter = New BinaryWriter(outputStream)
         Dim version As Integer = FilterVersion
-        ' Only layout version 2 is ever written; a release before k_15_0 is refused with an
+        ' Only layout version 2 is ever written; a release before Aegis_2022_2 is refused with an
         ' exception before any byte is written.
-        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.k_15_0 Then
+        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2022_2 Then
             version = 2
         Else
             Throw New calmeZo.Utilities.Serialization.Binary.VersionToWriteNotSupportedException(Me)

@@ -93,13 +93,13 @@ Public MustInherit Class GenericSortableTableItem(Of T)
 
     Protected Sub WriteFromChild(ByVal outputStream As System.IO.Stream, _
                                  ByVal saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
-        ' Version_2022_1 gets format 1, which has no filter block. Any release from
-        ' Version_2022_1_5 on gets format 2. Any other release throws instead of writing a format
+        ' Aegis_2022_1 gets format 1, which has no filter block. Any release from
+        ' Aegis_2022_2 on gets format 2. Any other release throws instead of writing a format
         ' it cannot read back.
         Select Case saveAsReleaseVersion
-            Case calmeZo.Aegis.Base.Version.Version_2022_1
+            Case calmeZo.Aegis.Base.Version.Aegis_2022_1
                 WriteVersion1(outputStream, saveAsReleaseVersion)
-            Case Is >= calmeZo.Aegis.Base.Version.Version_2022_1_5
+            Case Is >= calmeZo.Aegis.Base.Version.Aegis_2022_2
                 WriteVersion2(outputStream, saveAsReleaseVersion)
             Case Else
                 Throw New VersionToWriteNotSupportedException(Me)
@@ -360,7 +360,7 @@ System.Collections.Generic.List(Of TableItemRow)
         If Me._headers IsNot Nothing AndAlso Me._headers.Count > 0 Then
             ' Each filter narrows the output of the one before it, so several filter columns
             ' combine as AND. A row must pass every filter.
-            For Each filter In Me._filteringColumns
+            For Each filter As GenericFilteringColumn(Of T) In Me._filteringColumns
                 Dim checkFilter = filter
                 Dim matchingHeader = Me._headers.Where(Function(h)
                                                            Return h.Value = Convert.ToInt32(checkFilter.Column)

@@ -906,7 +906,7 @@ Public Class GlobalSettings
 		Dim buttons As New List(Of calmeZo.UI.Controls.Buttons.CustomButtonDefinition)
 		buttons.Add(New calmeZo.UI.Controls.Buttons.CustomButtonDefinition(My.Resources.UI_Strings.str_Continue, calmeZo.UI.Controls.Dialogs.CustomMessageBox.CloseFunction))
 		buttons.Add(New calmeZo.UI.Controls.Buttons.CustomButtonDefinition(My.Resources.UI_Strings.str_Email, AddressOf emailAction.Invoke))
-		Dim result = calmeZo.UI.Controls.Dialogs.CustomMessageBox.Show(Nothing, My.Resources.UI_Strings.str_Error_Loading_Most_Recent_Used, My.Resources.UI_Strings.str_An_error_occurred_while_Aegis_was, calmeZo.UI.Controls.Modules.MessageType.CriticalError, buttons, calmeZo.UI.Controls.Dialogs.CustomMessageBox.CloseFunction, Nothing, buttons(1), True, FormStartPosition.CenterScreen)
+		Dim result = calmeZo.UI.Controls.Dialogs.CustomMessageBox.Show(Nothing, My.Resources.UI_Strings.str_Error_Loading_Most_Recent_Used, My.Resources.UI_Strings.str_An_error_occurred_while_Aegis_was, calmeZo.UI.Controls.Modules.MessageType.Error, buttons, calmeZo.UI.Controls.Dialogs.CustomMessageBox.CloseFunction, Nothing, buttons(1), True, FormStartPosition.CenterScreen)
 
 		Dim plainDirectory = My.Computer.FileSystem.GetParentPath(json_path)
 
@@ -1084,7 +1084,7 @@ Public Class GlobalSettings
 				Dim num_slot_patterns = binary_reader.ReadInt32
 
 				For i As Integer = 1 To num_slot_patterns
-					Dim newpattern As SlotPattern = New SlotPattern(aegis_file_stream)
+					Dim newpattern As SlotPattern = SlotPattern.Read(aegis_file_stream)
 					' Patterns already in the library are skipped. New ones are added and
 					' written to the slot pattern folder.
 					If Not list.Contains(newpattern) Then

@@ -8,7 +8,7 @@ Imports calmeZo.Utilities
 
 <Designer(GetType(MyHatchStyleControl))>
 Public Class HatchBitmapComboBox
-    Inherits Controls.ComboBoxEx
+    Inherits DevComponents.DotNetBar.Controls.ComboBoxEx
     Implements INotifyPropertyChanged
 
 #Region " Private Variables "

@@ -176,5 +176,85 @@ Public Module HoleExtensions
     Return True
   End Function
 
+  ''' <summary>
+  ''' The signed angle between the ring's drill direction and the direction from the ring's reference
+  ''' point to the hole's collar or toe (as SlotExtensions.GetAverageSlotHoleAngle for a slot); NaN for
+  ''' any other AngleWith or without a ring.
+  ''' </summary>
+  <Extension()>
+  Public Function GetSortingAngle(hole As UUBase.Common.Core.Hole, re As RingEntity, angleWith As UUBase.Common.Core.HoleExtensions.AngleWith) As Double
+    If hole Is Nothing OrElse re Is Nothing OrElse re.Ring Is Nothing Then Return Double.NaN
+    Dim point As UUBase.Common.Math.Geometry.Point3
+    If angleWith = UUBase.Common.Core.HoleExtensions.AngleWith.Toe Then
+      point = hole.Toe
+    ElseIf angleWith = UUBase.Common.Core.HoleExtensions.AngleWith.Collar Then
+      point = hole.Collar
+    Else
+      Return Double.NaN
+    End If
+    If point Is Nothing Then Return Double.NaN
+    Dim aligned_plane As New UUBase.Common.Math.Geometry.CoordinatePlane3(re.ReferencePoint, re.Ring.plane.normal.azimuth() - Math.PI, 0, 0)
+    Dim angle = UUBase.Common.Math.Geometry.Vector3.SignedAngle(re.getDrillDirection(), (point - re.ReferencePoint).norm(), aligned_plane.normal)
+    If angle > Math.PI Then angle -= 2 * Math.PI
+    Return angle
+  End Function
+
+  ''' <summary>
+  ''' The hole's pivot across the pivoting region: its x in the pivot plane's XZ frame (as the slot's
+  ''' horizontal offset in SlotFactory.NewSlotAtHorizontalOffset). NaN without a region or pivot.
+  ''' </summary>
+  <Extension()>
+  Public Function GetHorizontalPivotOffset(hole As UUBase.Common.Core.Hole, re As RingEntity) As Double
+    If hole Is Nothing OrElse re Is Nothing OrElse re.PivotingRegion Is Nothing Then Return Double.NaN
+    Dim pivot = If(hole.PivotPoint, re.FindPivot(hole))
+    If pivot Is Nothing Then Return Double.NaN
+    Return pivot.transform(re.PivotingRegion.PivotPlane.getXZTransform).x
+  End Function
+
+  ''' <summary>
+  ''' The hole drilled again from the pivot at the horizontal offset given (its height in the pivot
+  ''' plane kept) towards its old toe, as SlotFactory.NewSlotAtHorizontalOffset moves a slot.
+  ''' </summary>
+  <Extension()>
+  Public Sub UpdatePivotOffset(hole As UUBase.Common.Core.Hole, offset As Double, re As RingEntity)
+    If hole Is Nothing OrElse re Is Nothing OrElse re.PivotingRegion Is Nothing OrElse re.RingSet Is Nothing OrElse Double.IsNaN(offset) Then Return
+    Dim pivot = If(hole.PivotPoint, re.FindPivot(hole))
+    If pivot Is Nothing Then Return
+    Dim pivot_plane = re.PivotingRegion.PivotPlane
+    Dim local = pivot.transform(pivot_plane.getXZTransform)
+    Dim moved = New UUBase.Common.Math.Geometry.Point3(offset, local.y, 0).transform(pivot_plane.getInverseXZTransform)
+    Dim line As New UUBase.Common.Math.Geometry.Line(moved, hole.Toe)
+    Dim newPivot = re.PivotingRegion.FindNearestPivot(line)
+    If newPivot Is Nothing Then Return
+    If Not re.Ring.PivotPoints.Contains(newPivot) Then re.Ring.PivotPoints.Add(newPivot)
+    ApplyDrilledHole(hole, DrillFrom(hole, New UUBase.Common.Math.Geometry.Line(newPivot, line.Direction), re), newPivot, re)
+  End Sub
+
+  ''' <summary>
+  ''' The hole drilled again at the rotation given (radians, clockwise from up in the ring plane) from
+  ''' the pivot it has, which is kept; the charges are not reloaded and no change is announced.
+  ''' </summary>
+  <Extension()>
+  Public Sub UpdateRotationKeepPivotNoReload(hole As UUBase.Common.Core.Hole, rotation As Double, re As RingEntity)
+    If hole Is Nothing OrElse re Is Nothing OrElse re.Ring Is Nothing OrElse re.RingSet Is Nothing OrElse Double.IsNaN(rotation) Then Return
+    Dim pivot = If(hole.PivotPoint, re.FindPivot(hole))
+    If pivot Is Nothing AndAlso re.PivotingRegion IsNot Nothing Then pivot = re.PivotingRegion.FindPivotOnLine(New UUBase.Common.Math.Geometry.Line(hole.Collar, hole.Toe))
+    If pivot Is Nothing Then Return
+    Dim plane = re.Ring.plane
+    Dim across = UUBase.Common.Math.Geometry.Vector3.Up.crossProduct(plane.normal).norm
+    Dim up = plane.normal.crossProduct(across).norm
+    Dim drilled = DrillFrom(hole, New UUBase.Common.Math.Geometry.Line(pivot, Math.Cos(rotation) * up + (-Math.Sin(rotation)) * across), re)
+    If drilled Is Nothing Then Return
+    hole.Collar = drilled.Collar
+    hole.Toe = drilled.Toe
+    hole.PivotPoint = pivot
+  End Sub
+
+  Private Function DrillFrom(hole As UUBase.Common.Core.Hole, line As UUBase.Common.Math.Geometry.Line, re As RingEntity) As UUBase.Common.Core.Hole
+    Dim stope = re.RingSet
+    Return stope.RingGenerator.DrillHole(line, hole.Radius, re.Ring.plane, stope.Drill.MaximumHoleLength, re.DrillingParameters,
+                                         If(re.UsePivotingRegionAsDrift, re.PivotingRegion.PlacementBoundary(re.getPlane()).GetSegments, Nothing))
+  End Function
+
 End Module
 End Namespace

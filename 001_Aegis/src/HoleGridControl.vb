@@ -449,14 +449,14 @@ Public Class HoleGridControl
         ' Clicking the unit option that is already checked does nothing, so Units is not set again
         ' to its current value.
         If Not (Me.btn_units_metric.Checked) Then
-            Me.HoleGridViewModel.Settings.Units = AwesomeGridEnumerations.GridUnits.m
+            Me.HoleGridViewModel.Settings.Units = AwesomeGridEnumerations.GridUnits.Metric
         End If
     End Sub
 
     Private Sub btn_units_imperial_Click(sender As Object, e As EventArgs) Handles btn_units_imperial.Click
         ' This only applies when the option is not checked yet, the same as the metric option.
         If Not Me.btn_units_imperial.Checked Then
-            Me.HoleGridViewModel.Settings.Units = AwesomeGridEnumerations.GridUnits.ft
+            Me.HoleGridViewModel.Settings.Units = AwesomeGridEnumerations.GridUnits.Imperial
         End If
     End Sub
 

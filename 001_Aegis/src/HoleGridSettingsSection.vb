@@ -61,14 +61,14 @@ Public Class HoleGridSettingsSection
     ''' control raises its change handler, which writes the same value back.
     ''' </summary>
     Private Sub On_PropertyChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
-        If e.PropertyName = PropName.UNITS Then
+        If e.PropertyName = NameOf(Display_settings.Units) Then
             ' Enum values are used as list positions, so GridUnits must stay numbered 0, 1, 2… in
             ' list order.
             cbo_units.SelectedIndex = CInt(Display_settings.Units)
             Return
         End If
 
-        If e.PropertyName = PropName.PROMPT_TO_KEEP_MANUAL_EDITS Then
+        If e.PropertyName = NameOf(Display_settings.PromptToKeepManualEdits) Then
             chk_prompt_to_keep_manual_edits.Checked = Display_settings.PromptToKeepManualEdits
         End If
     End Sub

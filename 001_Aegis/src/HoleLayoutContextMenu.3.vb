@@ -227,7 +227,7 @@ Partial Public Class HoleLayoutContextMenu
 
         ' The select-all entry is tagged with the whole List(Of PrimingPoint). The handler
         ' therefore gets either one PrimingPoint or a list in Tag.
-        Dim selectItems As New ContextMenuItem(_holeContextMenu, UiResources.Str_select_all)
+        Dim selectItems As New ContextMenuItem(_holeContextMenu, My.Resources.UI_Strings.str_Select_All)
         selectItems.BeginGroup = True
         selectItems.Tag = points
         AddHandler selectItems.Click, handler
@@ -311,25 +311,25 @@ Partial Public Class HoleLayoutContextMenu
     Private Sub addSlotPatternCommand(ByVal item As ButtonItem, ByVal disabled As Boolean)
         'Select Slot
         If Not disabled Then
-            Dim selectSlotPattern As New ContextMenuItem(_holeContextMenu, My.Resources.UI_Strings.str_Select_Slot) With {.GroupName = Functions.GetDictionaryValue(27516), .Image = My.Resources.slot_pattern_16x16}
-            AddHandler selectSlotPattern.Click, AddressOf Me.selectSlotPatternMi_Click
+            Dim selectSlotPattern As New ContextMenuItem(_holeContextMenu, My.Resources.UI_Strings.str_Select_Slot) With {.GroupName = k.agb.awqd(27516), .Image = My.Resources.slot_pattern_16x16}
+            AddHandler selectSlotPattern.Click, AddressOf Me.yak
             item.SubItems.Add(selectSlotPattern)
         End If
 
         'Slot pattern remove
         If Not _slot.IsInBlast Then
             removeSlot = New ContextMenuItem(_holeContextMenu, My.Resources.UI_Strings.str_Remove_Slot) With {
-                .GroupName = Functions.GetDictionaryValue(27516), .Image = My.Resources.slot_pattern_remove_16x16
+                .GroupName = k.agb.awqd(27516), .Image = My.Resources.slot_pattern_remove_16x16
                 }
-            AddHandler removeSlot.Click, AddressOf Me.removeSlotPatternMi_Click
+            AddHandler removeSlot.Click, AddressOf Me.yal
             item.SubItems.AddRange({removeSlot})
         End If
         'Slot Explode 
         If _ringEntity IsNot Nothing AndAlso RingEntityAccessors.isRingEntityExplodable(_ringEntity) Then
             explodeSlotPattern = New ContextMenuItem(_holeContextMenu, My.Resources.UI_Strings.str_Explode_Slot) With {
-                .GroupName = Functions.GetDictionaryValue(27516)
+                .GroupName = k.agb.awqd(27516)
             }
-            AddHandler explodeSlotPattern.Click, AddressOf Me.explodeSlotPatternMi_Click
+            AddHandler explodeSlotPattern.Click, AddressOf Me.SlotExplode
             item.SubItems.AddRange({explodeSlotPattern})
         End If
 
@@ -342,9 +342,9 @@ Partial Public Class HoleLayoutContextMenu
         If Not disabled Then
             Dim submenuItem As New _
                 ContextMenuItem(_holeContextMenu, My.Resources.UI_Strings.str_Select_Slot_Deck) With
-                {.GroupName = Functions.GetDictionaryValue(47032),
+                {.GroupName = k.agb.awqd(47032),
                  .Image = My.Resources.slot_deck_16x16}
-            AddSlotDeck(submenuItem, AddressOf Me.selectSlotDeck_Click)
+            AddSlotDeck(submenuItem, AddressOf Me.yan)
             item.SubItems.Add(submenuItem)
         End If
 
@@ -357,15 +357,15 @@ Partial Public Class HoleLayoutContextMenu
         'Delete deck 
         deleteDeckSlotMenu = New _
               ContextMenuItem(_holeContextMenu, My.Resources.UI_Strings.str_Delete_Slot_Deck) _
-              With {.GroupName = Functions.GetDictionaryValue(47032),
+              With {.GroupName = k.agb.awqd(47032),
               .Image = My.Resources.slot_deck_delete_16x16}
-        AddSlotDeck(deleteDeckSlotMenu, AddressOf Me.deleteSlotDeck_Click)
+        AddSlotDeck(deleteDeckSlotMenu, AddressOf Me.OnRemoveSlotDeck)
 
         'Split Deck
         splitDeckSlotMenu = New _
                     ContextMenuItem(_holeContextMenu, My.Resources.UI_Strings.str_Split_Slot_Deck) _
-                    With {.GroupName = Functions.GetDictionaryValue(47032), .Image = My.Resources.split_charge_16x16}
-        AddSlotDeck(splitDeckSlotMenu, AddressOf Me.splitSlotDeck_Click)
+                    With {.GroupName = k.agb.awqd(47032), .Image = My.Resources.split_charge_16x16}
+        AddSlotDeck(splitDeckSlotMenu, AddressOf Me.yao)
 
         item.SubItems.AddRange({deleteDeckSlotMenu, splitDeckSlotMenu})
 
@@ -377,9 +377,9 @@ Partial Public Class HoleLayoutContextMenu
 
         If Not disabled Then
             Dim selectPrimingPoints As New ContextMenuItem(_holeContextMenu, My.Resources.UI_Strings.str_Select_Priming_Point) With {
-                .GroupName = Functions.GetDictionaryValue(28292)
+                .GroupName = k.agb.awqd(28292)
                 }
-            AddCommands(selectPrimingPoints, AddressOf Me.SelectPrimingPointMi_Click, False)
+            AddCommands(selectPrimingPoints, AddressOf Me.OnSelectPrimingPoint, False)
             item.SubItems.Add(selectPrimingPoints)
         End If
 
@@ -391,37 +391,37 @@ Partial Public Class HoleLayoutContextMenu
         End If
         'Delete Priming Point 
         removePrimingPoints = New ContextMenuItem(_holeContextMenu, My.Resources.UI_Strings.str_Delete_Priming_Point) With {
-            .GroupName = Functions.GetDictionaryValue(28292),
+            .GroupName = k.agb.awqd(28292),
             .Image = My.Resources.delete_16x16}
-        AddCommands(removePrimingPoints, AddressOf Me.RemoveObjectMi_Click, False)
+        AddCommands(removePrimingPoints, AddressOf Me.OnDeletePrimingPoint, False)
 
-        addPrimingPointCustomNumberMenu = New ContextMenuItem(_holeContextMenu, Functions.GetDictionaryValue(47036)) With {.GroupName = Functions.GetDictionaryValue(28292)}
+        addPrimingPointCustomNumberMenu = New ContextMenuItem(_holeContextMenu, k.agb.awqd(47036)) With {.GroupName = k.agb.awqd(28292)}
         ' The custom-number and top-number commands are tagged with the existing priming points.
         ' They get the point itself, or a list through the select-all entry.
-        AddPrimingPoints(addPrimingPointCustomNumberMenu, AddressOf Me.addCustomNumberOfPriminingPoints_Click)
+        AddPrimingPoints(addPrimingPointCustomNumberMenu, AddressOf Me.OnEditPrimingPointDelayNumber)
 
-        addPrimingPointSubmenuMenu = New ContextMenuItem(_holeContextMenu, Functions.GetDictionaryValue(47040)) With {.GroupName = Functions.GetDictionaryValue(28292)}
-        AddPrimingPoints(addPrimingPointSubmenuMenu, AddressOf Me.addTopNumberOfPriminingPoints_Click)
+        addPrimingPointSubmenuMenu = New ContextMenuItem(_holeContextMenu, k.agb.awqd(47040)) With {.GroupName = k.agb.awqd(28292)}
+        AddPrimingPoints(addPrimingPointSubmenuMenu, AddressOf Me.OnEditPrimingPointDelay)
 
         'Add Point 
         addPrimingPointMenu = New ContextMenuItem(_holeContextMenu, My.Resources.UI_Strings.str_Add_Priming_Point) With {
-            .GroupName = Functions.GetDictionaryValue(28292)}
-        AddCharges(addPrimingPointMenu, AddressOf Me.AddPrimingPointMi_Click)
+            .GroupName = k.agb.awqd(28292)}
+        AddCharges(addPrimingPointMenu, AddressOf Me.yae)
 
         ' The null-conditional chain yields Nothing when the charge, ring, ring set or scenario is
         ' missing. It does not throw.
         Dim chargeBlast As Blast = _charge?.Blast(_ringEntity?.RingSet?.Scenario)
         'Change Primer 
         BlastChangePrimerMenu = New ContextMenuItem(_holeContextMenu, My.Resources.UI_Strings.str_Change_Primer) With {
-            .GroupName = Functions.GetDictionaryValue(28292),
+            .GroupName = k.agb.awqd(28292),
             .Image = My.Resources.primer_16x16}
         ' Each command's enabled state follows its own lock bit on the charge's blast.
-        addPrimerCommand(BlastChangePrimerMenu, chargeBlast.IsSafeLocked(Blast.LockedBit.Primer))
+        setPrimers(BlastChangePrimerMenu, chargeBlast.IsSafeLocked(Blast.LockedBit.Primer))
         'Change Detonator
         BlastChangeDetonatorMenu = New ContextMenuItem(_holeContextMenu, My.Resources.UI_Strings.str_Change_Detonator) With {
-            .GroupName = Functions.GetDictionaryValue(28292),
+            .GroupName = k.agb.awqd(28292),
                     .Image = My.Resources.detonator_16x16}
-        addDetonatorCommand(BlastChangeDetonatorMenu, chargeBlast.IsSafeLocked(Blast.LockedBit.Detonator))
+        setDetonators(BlastChangeDetonatorMenu, chargeBlast.IsSafeLocked(Blast.LockedBit.Detonator))
         ' Disable rest 
         If chargeBlast.IsSafeLocked(Blast.LockedBit.PrimingRemove) Then
             removePrimingPoints.Enabled = False

@@ -38,8 +38,8 @@ Partial Public Class HoleLayoutContextMenu
       ' add charge
       addCharge = New ContextMenuItem(menuBar, My.Resources.UI_Strings.str_Add_Charge) With {
         .GroupName = cMenuGroupNameHole,
-        .Image = UU_Resources.charge_new_16x16}
-      AddHandler addCharge.Click, AddressOf addCharge_Click
+        .Image = My.Resources.charge_new_16x16}
+      AddHandler addCharge.Click, AddressOf yaf
       target.SubItems.Add(addCharge)
 
     Else
@@ -49,7 +49,7 @@ Partial Public Class HoleLayoutContextMenu
         ' select charge
         Dim selectCharge As New ContextMenuItem(menuBar, My.Resources.UI_Strings.str_Select_Charge) With {
           .GroupName = cMenuGroupNameHole}
-        addClickHandler(selectCharge, AddressOf selectCharge_Click)
+        AddCharges(selectCharge, AddressOf OnSelectCharge)
         target.SubItems.Add(selectCharge)
       End If
 
@@ -58,8 +58,8 @@ Partial Public Class HoleLayoutContextMenu
         ' add charge
         addCharge = New ContextMenuItem(menuBar, My.Resources.UI_Strings.str_Add_Charge) With {
           .GroupName = cMenuGroupNameHole,
-          .Image = UU_Resources.charge_new_16x16}
-        AddHandler addCharge.Click, AddressOf addCharge_Click
+          .Image = My.Resources.charge_new_16x16}
+        AddHandler addCharge.Click, AddressOf yaf
         target.SubItems.Add(addCharge)
       End If
 
@@ -69,13 +69,13 @@ Partial Public Class HoleLayoutContextMenu
         ' delete charge
         delCharge = New ContextMenuItem(menuBar, My.Resources.UI_Strings.str_Delete_Charge) With {
           .GroupName = cMenuGroupNameHole,
-          .Image = UU_Resources.delete_16x16}
-        addClickHandler(delCharge, AddressOf deleteCharge_Click)
+          .Image = My.Resources.delete_16x16}
+        AddCharges(delCharge, AddressOf OnDeleteCharge)
 
         ' split charge
         splitCharge = New ContextMenuItem(menuBar, My.Resources.UI_Strings.str_Split_Charge) With {
           .GroupName = cMenuGroupNameHole}
-        addClickHandler(splitCharge, AddressOf splitCharge_Click)
+        AddCharges(splitCharge, AddressOf sChargeToolStripMenuItem_Click)
 
         target.SubItems.AddRange(New BaseItem() {delCharge, splitCharge})
 
@@ -85,7 +85,7 @@ Partial Public Class HoleLayoutContextMenu
           ' explosives
           newExplosive = New ContextMenuItem(menuBar, My.Resources.UI_Strings.str_Change_Explosive) With {
             .GroupName = cMenuGroupNameHole,
-            .Image = UU_Resources.explosive_16x16}
+            .Image = My.Resources.explosive_16x16}
           setExplosive(newExplosive)
           target.SubItems.AddRange(New BaseItem() {newExplosive})
         End If
@@ -196,7 +196,7 @@ Partial Public Class HoleLayoutContextMenu
 
       Dim explosiveItem As New ContextMenuItem(menuBar, choice.DisplayName) With {
         .Tag = choice}
-      AddHandler explosiveItem.Click, AddressOf explosive_Click
+      AddHandler explosiveItem.Click, AddressOf yaa
       item.SubItems.Add(explosiveItem)
 
       ' try to check the explosive of the charge
@@ -233,7 +233,7 @@ Partial Public Class HoleLayoutContextMenu
 
       Dim explosiveItem As New ContextMenuItem(menuBar, choice.DisplayName) With {
         .Tag = choice}
-      AddHandler explosiveItem.Click, AddressOf existingExplosive_Click
+      AddHandler explosiveItem.Click, AddressOf xzz
       item.SubItems.Add(explosiveItem)
 
       ' try to check the explosive loaded in the hole

@@ -75,7 +75,7 @@ Partial Public Class HoleLayoutContextMenu
     Private Sub yab(parent As ButtonItem, holeSelected As Boolean)
         If Not holeSelected Then
             Dim selectHoleItem As New ContextMenuItem(xws, My.Resources.UI_Strings.str_Select_Hole) With {
-                .GroupName = AppName
+                .GroupName = cMenuGroupNameHole
             }
             AddHandler selectHoleItem.Click, AddressOf yah
             parent.SubItems.Add(selectHoleItem)
@@ -88,10 +88,10 @@ Partial Public Class HoleLayoutContextMenu
         End If
 
         xxv = New ContextMenuItem(xws, My.Resources.UI_Strings.str_Delete_Hole) With {
-            .GroupName = AppName,
+            .GroupName = cMenuGroupNameHole,
             .Image = My.Resources.delete_16x16
         }
-        AddHandler xxv.Click, AddressOf yax
+        AddHandler xxv.Click, AddressOf OnDeleteHole
         parent.SubItems.AddRange(New BaseItem() {xxv})
 
         ' Delete is offered for any hole not in a blast; the parameter submenus only for the
@@ -101,42 +101,42 @@ Partial Public Class HoleLayoutContextMenu
         End If
 
         xxw = New ContextMenuItem(xws, My.Resources.UI_Strings.str_Hole_Diameter) With {
-                .GroupName = AppName,
+                .GroupName = cMenuGroupNameHole,
                 .Image = My.Resources.hole_diameter_16x16
         }
         yac(xxw)
 
         xyg = New ContextMenuItem(xws, My.Resources.UI_Strings.str_Ignore_Contact) With {
-                .GroupName = AppName
+                .GroupName = cMenuGroupNameHole
         }
-        AddHandler xyg.Click, AddressOf yba
+        AddHandler xyg.Click, AddressOf OnToggleIgnoreContacts
         xyh = New ContextMenuItem(xws, My.Resources.UI_Strings.str_Extend_to_Breakthrough) With {
-                .GroupName = AppName
+                .GroupName = cMenuGroupNameHole
         }
-        AddHandler xyh.Click, AddressOf ybb
+        AddHandler xyh.Click, AddressOf OnToggleExtendToBreakthrough
         xyi = New ContextMenuItem(xws, My.Resources.UI_Strings.str_More_Parameters) With {
-                .GroupName = AppName,
+                .GroupName = cMenuGroupNameHole,
                 .Image = My.Resources.settings_options_16x16
         }
 
-        AddHandler xyi.Click, AddressOf yaz
+        AddHandler xyi.Click, AddressOf OnMoreParms
         xyj = New ContextMenuItem(xws, My.Resources.UI_Strings.str_Drilling_Parameters) With {
-                .GroupName = AppName,
+                .GroupName = cMenuGroupNameHole,
                 .Image = My.Resources.drill_settings_16x16
         }
         xyj.SubItems.AddRange(New BaseItem() {xxw, xyg, xyh, xyi})
         parent.SubItems.Add(xyj)
 
         xym = New ContextMenuItem(xws, My.Resources.UI_Strings.str_Loading_Parameters) With {
-                .GroupName = AppName,
+                .GroupName = cMenuGroupNameHole,
                 .Image = My.Resources.loading_settings_16x16
         }
-        xzw(xym)
+        setExplosive_Existing(xym)
 
         xyk = New ContextMenuItem(xws, My.Resources.UI_Strings.str_Breakthrough) With {
-                .GroupName = AppName
+                .GroupName = cMenuGroupNameHole
         }
-        AddHandler xyk.Click, AddressOf yay
+        AddHandler xyk.Click, AddressOf OnToggleBreakthrough
 
         parent.SubItems.AddRange(New BaseItem() {xyj, xym, xyk})
 

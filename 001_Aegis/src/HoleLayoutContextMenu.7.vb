@@ -59,6 +59,12 @@ Partial Public Class HoleLayoutContextMenu
         Private contextCharge As Charge
         Private contextHole As Hole
 
+        Public Sub New(ByVal point As Point3, ByVal charge As Charge, ByVal hole As Hole)
+            contextPoint = point
+            contextCharge = charge
+            contextHole = hole
+        End Sub
+
         Public ReadOnly Property Point() As Point3
             Get
                 Return contextPoint
@@ -85,6 +91,11 @@ Partial Public Class HoleLayoutContextMenu
     Public Class NewSlotHoleLayoutContextEventArgs
         Inherits HoleLayoutContextEventArgs
         Private slotPattern As SlotPattern
+
+        Public Sub New(ByVal point As Point3, ByVal pattern As SlotPattern)
+            MyBase.New(point, Nothing, Nothing)
+            slotPattern = pattern
+        End Sub
 
         Public ReadOnly Property Pattern() As SlotPattern
             Get

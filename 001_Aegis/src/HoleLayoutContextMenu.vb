@@ -69,7 +69,149 @@ Partial Public Class HoleLayoutContextMenu
     Private _ExtraMenuItem7 As ContextMenuItem
     Private _ExtraMenuItem8 As ContextMenuItem
 
-    Private m_ItemHandler As ItemHandler
+
+#End Region
+
+#Region "Construction"
+
+    ''' <summary>The group the hole, charge and loading items are shown in.</summary>
+    Private Const cMenuGroupNameHole As String = "Hole"
+
+    ''' <summary>What the menu was opened on.</summary>
+    Private Enum ContextKind
+        Ring
+        Hole
+        Charge
+        PrimingPoint
+        Slot
+        SlotDeck
+    End Enum
+
+    ''' <summary>The ring's menu at the clicked point: holes, charges and ring commands.</summary>
+    Public Sub New(ByVal ringEntity As RingEntity, ByVal point As Point3, ByVal bar As ContextMenuBar, ByVal allowEdit As Boolean)
+        SetContext(ringEntity, point, bar, ContextKind.Ring)
+        AddRingItems()
+        Me.AllowEdit = allowEdit
+    End Sub
+
+    ''' <summary>The menu of the ring's slot; selected leaves out its select item.</summary>
+    Public Sub New(ByVal ringEntity As RingEntity, ByVal slot As Slot, ByVal point As Point3, ByVal selected As Boolean, ByVal allowEdit As Boolean)
+        SetContext(ringEntity, point, Nothing, ContextKind.Slot)
+        m_slot = slot
+        _slot = slot
+        addSlotPatternCommand(Me, selected)
+        addSlotDeckCommand(Me, False)
+        Me.AllowEdit = allowEdit
+    End Sub
+
+    ''' <summary>The menu of a deck of the ring's slot.</summary>
+    Public Sub New(ByVal ringEntity As RingEntity, ByVal slotDeck As SlotDeck, ByVal point As Point3, ByVal selected As Boolean, ByVal allowEdit As Boolean)
+        SetContext(ringEntity, point, Nothing, ContextKind.SlotDeck)
+        m_slotDeck = slotDeck
+        _slotDeck = slotDeck
+        m_slot = slotDeck?.Slot
+        _slot = slotDeck?.Slot
+        addSlotDeckCommand(Me, selected)
+        Me.AllowEdit = allowEdit
+    End Sub
+
+    ''' <summary>The menu of a hole: selecting, deleting, its drilling and loading parameters and its charges.</summary>
+    Public Sub New(ByVal ringEntity As RingEntity, ByVal hole As Hole, ByVal point As Point3, ByVal selected As Boolean, ByVal allowEdit As Boolean)
+        SetContext(ringEntity, point, Nothing, ContextKind.Hole)
+        SetHole(hole)
+        yab(Me, selected)
+        setCharges(Me, False)
+        Me.AllowEdit = allowEdit
+    End Sub
+
+    ''' <summary>The menu of a charge: its hole's charges, its explosive and its priming.</summary>
+    Public Sub New(ByVal ringEntity As RingEntity, ByVal charge As Charge, ByVal point As Point3, ByVal selected As Boolean, ByVal allowEdit As Boolean)
+        SetContext(ringEntity, point, Nothing, ContextKind.Charge)
+        SetHole(charge?.Hole)
+        m_charge = charge
+        _charge = charge
+        xwv = charge
+        selectedCharge = charge
+        setCharges(Me, selected)
+        addPrimingPointCommand(Me, False)
+        Me.AllowEdit = allowEdit
+    End Sub
+
+    ''' <summary>The menu of a priming point: selecting, deleting, its delay, primer and detonator.</summary>
+    Public Sub New(ByVal ringEntity As RingEntity, ByVal primingPoint As PrimingPoint, ByVal point As Point3, ByVal selected As Boolean, ByVal allowEdit As Boolean)
+        SetContext(ringEntity, point, Nothing, ContextKind.PrimingPoint)
+        SetHole(primingPoint?.Charge?.Hole)
+        m_charge = primingPoint?.Charge
+        _charge = primingPoint?.Charge
+        xwv = primingPoint?.Charge
+        selectedCharge = primingPoint?.Charge
+        m_priminingPoint = primingPoint
+        _primingPoint = primingPoint
+        selectedPrimingPoint = primingPoint
+        addPrimingPointCommand(Me, selected)
+        Me.AllowEdit = allowEdit
+    End Sub
+
+    ''' <summary>The pieces of this menu name the ring, the clicked point and the menu bar each their own way.</summary>
+    Private Sub SetContext(ByVal ringEntity As RingEntity, ByVal point As Point3, ByVal bar As ContextMenuBar, ByVal kind As ContextKind)
+        m_ringEntity = ringEntity
+        _ringEntity = ringEntity
+        xwt = ringEntity
+        entity = ringEntity
+        m_ring = ringEntity
+        m_point = point
+        _point3 = point
+        xwx = point
+        m_selectedPoint = point
+        contextPoint = point
+        m_cbrControl = bar
+        _holeContextMenu = bar
+        xws = bar
+        menuBar = bar
+        m_GlobalSettings = ringEntity?.RingSet?.Scenario?.Project?.GlobalSettings
+        xxb = m_GlobalSettings
+        menuKind = kind
+        m_slot = ringEntity?.Ring?.Slot
+        _slot = m_slot
+        InitSlotGallery()
+    End Sub
+
+    Private Sub SetHole(ByVal hole As Hole)
+        m_hole = hole
+        _hole = hole
+        xww = hole
+        selectedHole = hole
+        m_selectedHole = hole
+    End Sub
+
+    ''' <summary>The ring's own commands: new and copied holes, several holes or charges at once, the ring's neighbours, drilling range and iso-surface.</summary>
+    Private Sub AddRingItems()
+        _InsertHolesItem = RingItem(My.Resources.UI_Strings.str_Add_Hole, AddressOf yag)
+        _CopyHolesItem = RingItem(My.Resources.UI_Strings.str_Copy, AddressOf HandleCopyHoles)
+        _CrpHolesItem = RingItem(My.Resources.UI_Strings.str_Extend_Contract_Holes, AddressOf OnExtendContractHoles)
+        _DeleteHolesItem = RingItem(My.Resources.UI_Strings.str_Delete_Multiple_Holes, AddressOf OnDeleteMultipleHoles)
+        _DeleteMultipleItem = RingItem(My.Resources.UI_Strings.str_Delete_Charges, AddressOf OnDeleteMultipleCharge)
+        _AddRingOnTheLeft = RingItem(My.Resources.UI_Strings.str_Add_Ring_Before, AddressOf OnAddNewRingOnTheLeft)
+        _AddRingMenuItem = RingItem(My.Resources.UI_Strings.str_Add_Ring_After, AddressOf OnAddNewRingOnTheRight)
+        _DeleteRingItem = RingItem(My.Resources.UI_Strings.str_Delete_Ring, AddressOf OnDeleteRing)
+        _SwapRingItem = RingItem(My.Resources.UI_Strings.str_Flip_Ring, AddressOf OnFlipRing)
+        _MoveRingsItem = RingItem(My.Resources.UI_Strings.str_Move_Rings, AddressOf MoveExistingRings)
+        _ReDrillRingItem = RingItem(My.Resources.UI_Strings.str_Re_Drill, AddressOf yam)
+        _RingToolSettingsItem = RingItem(My.Resources.UI_Strings.str_Collar_Spacing, AddressOf OnSetColDrive)
+        _DesignSurfaceItem = RingItem(My.Resources.UI_Strings.str_Manual_Drilling_Range, AddressOf OnSetDrillRegion)
+        _DesignSurfaceItem.Checked = m_ringEntity IsNot Nothing AndAlso m_ringEntity.PivotingRegionIsManual
+        _StratigraphyAnalysisItem = RingItem(My.Resources.UI_Strings.str_Isosurface_Ring, AddressOf IsoSurface)
+        _AddRingOnTheLeft.BeginGroup = True
+        _ReDrillRingItem.BeginGroup = True
+        _StratigraphyAnalysisItem.BeginGroup = True
+    End Sub
+
+    Private Function RingItem(ByVal text As String, ByVal handler As EventHandler) As ContextMenuItem
+        Dim item As New ContextMenuItem(m_cbrControl, text)
+        AddHandler item.Click, handler
+        SubItems.Add(item)
+        Return item
+    End Function
 
 #End Region
 

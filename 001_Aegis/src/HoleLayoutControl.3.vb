@@ -20,7 +20,7 @@ Partial Public Class HoleLayoutControl
         Dim plane As Plane3 = _ringEntity.Ring.plane
         ' Holding Control keeps the hole's original length: the new hole is cut back or extended
         ' along its new direction to _selectedHole.length.
-        If ModifierKeys = Keys.Control Then
+        If ModifierKeys = System.Windows.Forms.Keys.Control Then
             Me.Cursor = Cursors.Cross
             Dim hole2 As Hole = ygv(_ringEntity, _selectedHole, a, _start, _startWorld)
             If hole2 IsNot Nothing Then
@@ -80,7 +80,7 @@ Partial Public Class HoleLayoutControl
     End Function
 
     Private Function ygw(ByVal a As Point) As Hole
-        If ModifierKeys = Keys.Control Then
+        If ModifierKeys = System.Windows.Forms.Keys.Control Then
             Me.Cursor = Cursors.Cross
             DragHolePivotKeepingDirection(_ringEntity, _selectedHole, a, _start, _startWorld)
             Return Nothing

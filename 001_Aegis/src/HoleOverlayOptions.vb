@@ -166,7 +166,7 @@ Public Class HoleOverlayOptions
         ShowOverlay = SwitchPlannedOverlay.Value
     End Sub
 
-    Private Sub HoleWidthTextbox_ValueChanged(sender As Object, e As EventArgs) Handles HoleWidthTextbox.ValueChanged
+    Private Sub HoleWidthTextbox_ValueChanged(sender As Object, e As EventArgs) Handles HoleWidthTextbox.RoundedValueChanged
         HoleWidth = CSng(HoleWidthTextbox.Value)
     End Sub
 
@@ -174,7 +174,7 @@ Public Class HoleOverlayOptions
         SetClrValues()
     End Sub
 
-    Private Sub HoleLineStyleDropdown_SelectedValueChanged(selectedStyle As Nullable(Of System.Drawing.Drawing2D.DashStyle)) Handles HoleLineStyleDropdown.SelectedValueChanged
+    Private Sub HoleLineStyleDropdown_SelectedValueChanged(sender As Object, e As EventArgs) Handles HoleLineStyleDropdown.SelectedValueChanged
         ' An empty dash selection is treated as 0, which is DashStyle.Solid.
         HoleLineStyle = CType(If(HoleLineStyleDropdown.SelectedDashStyle, 0), System.Drawing.Drawing2D.DashStyle)
     End Sub

@@ -21,12 +21,12 @@ Partial Public Class HyperbolicChartOptionsForm
     ''' Line style fields hold cloned copies made in SaveChartSamples, not references to the live
     ''' chart styles.
     ''' </summary>
-    Private _saved_internal_projection_predicted_fit_series_limit_line As LineStyle
+    Private _saved_internal_projection_predicted_fit_series_limit_line As UUBase.Common.ObjectStyles.LineStyle2
     Private _saved_backgroud_data_point_color As Color
     Private _saved_selected_data_point_color As Color
 
     Private _saved_fill_hyperbolas_checked As Boolean
-    Private _saved_internal_projection_hyperbolas As LineStyle
+    Private _saved_internal_projection_hyperbolas As UUBase.Common.ObjectStyles.LineStyle2
     Private _saved_show_legend_for_hyperbolas As Boolean
 
     Private _saved_y_axis_maintain_aspect_ratio As Boolean
@@ -41,16 +41,16 @@ Partial Public Class HyperbolicChartOptionsForm
     Private _saved_show_focus_point As Boolean
     Private _saved_show_hyperbolic_break_area As Boolean
 
-    Private _saved_regression_fit_limit_line As LineStyle
-    Private _saved_reflected_side_envelope_limit_line As LineStyle
-    Private _saved_alternative_failure_limit_line As LineStyle
+    Private _saved_regression_fit_limit_line As UUBase.Common.ObjectStyles.LineStyle2
+    Private _saved_reflected_side_envelope_limit_line As UUBase.Common.ObjectStyles.LineStyle2
+    Private _saved_alternative_failure_limit_line As UUBase.Common.ObjectStyles.LineStyle2
 
-    Private _saved_internal_projection_dcs_limit_line As LineStyle
-    Private _saved_internal_projection_scs_limit_line As LineStyle
-    Private _saved_internal_projection_dts_limit_line As LineStyle
-    Private _saved_internal_projection_sts_limit_line As LineStyle
-    Private _saved_internal_projection_borehole_wall_limit_line As LineStyle
-    Private _saved_internal_projection_free_face_limit_line As LineStyle
+    Private _saved_internal_projection_dcs_limit_line As UUBase.Common.ObjectStyles.LineStyle2
+    Private _saved_internal_projection_scs_limit_line As UUBase.Common.ObjectStyles.LineStyle2
+    Private _saved_internal_projection_dts_limit_line As UUBase.Common.ObjectStyles.LineStyle2
+    Private _saved_internal_projection_sts_limit_line As UUBase.Common.ObjectStyles.LineStyle2
+    Private _saved_internal_projection_borehole_wall_limit_line As UUBase.Common.ObjectStyles.LineStyle2
+    Private _saved_internal_projection_free_face_limit_line As UUBase.Common.ObjectStyles.LineStyle2
 
     Private _saved_internal_projection_x_commas As Boolean
     Private _saved_internal_projection_show_legend1 As Boolean
@@ -64,9 +64,9 @@ Partial Public Class HyperbolicChartOptionsForm
 
     Private _saved_original_reflection_point_series_color As Color
 
-    Private _saved_hyperbola_series_limit_line As LineStyle
-    Private _saved_pattern_burden_series_limit_line As LineStyle
-    Private _saved_asymptote_series_limit_line As LineStyle
+    Private _saved_hyperbola_series_limit_line As UUBase.Common.ObjectStyles.LineStyle2
+    Private _saved_pattern_burden_series_limit_line As UUBase.Common.ObjectStyles.LineStyle2
+    Private _saved_asymptote_series_limit_line As UUBase.Common.ObjectStyles.LineStyle2
 
     Private _saved_a_val_point_color As Color
     Private _saved_b_val_point_color As Color
@@ -89,65 +89,65 @@ Partial Public Class HyperbolicChartOptionsForm
     Private Sub SetupDataBindings()
 
         'Hyperbola chart
-        HyperbolicLengthLineStylePickerButton1.DataBindings.Add("CustomLineStyle", HyperbolicChart, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_HyperLengthSeriesLineStyle, True, DataSourceUpdateMode.OnPropertyChanged)
+        HyperbolicLengthLineStylePickerButton1.DataBindings.Add("CustomLineStyle", HyperbolicChart, HyperbolaChart.PI_HyperbolicLength_SERIES_LINE_STYLE, True, DataSourceUpdateMode.OnPropertyChanged)
         ' One list of property names serves both charts, so HyperbolicChart must expose a public
         ' property with each name bound to it here. If a name is missing, DataBindings.Add throws
         ' ArgumentException when the binding is created.
-        HyperbolicCurveLineStylePickerButton.DataBindings.Add("CustomLineStyle", HyperbolicChart, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_HyperbolaSeriesLineStyle, True, DataSourceUpdateMode.OnPropertyChanged)
-        PatternBurdenLineStylePickerButton.DataBindings.Add("CustomLineStyle", HyperbolicChart, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_PatternBurdenSeriesLineStyle, True, DataSourceUpdateMode.OnPropertyChanged)
-        AsymptoteLineStylePickerButton.DataBindings.Add("CustomLineStyle", HyperbolicChart, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_AsymptoteSeriesLineStyle, True, DataSourceUpdateMode.OnPropertyChanged)
-        BlastRadiusLineStylePickerButton1.DataBindings.Add("CustomLineStyle", HyperbolicChart, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_BlastSeriesLineStyle, True, DataSourceUpdateMode.OnPropertyChanged)
-        AVertexColorPickerButton.DataBindings.Add("CustomColor", HyperbolicChart, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_AValuePointColor, True, DataSourceUpdateMode.OnPropertyChanged)
-        BVertexColorPickerButton.DataBindings.Add("CustomColor", HyperbolicChart, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_BValuePointColor, True, DataSourceUpdateMode.OnPropertyChanged)
-        FocusPointColorPickerButton1.DataBindings.Add("CustomColor", HyperbolicChart, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_FocusPointColor, True, DataSourceUpdateMode.OnPropertyChanged)
-        BoreholeColorPickerButton.DataBindings.Add("CustomColor", HyperbolicChart, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_BoreholeScatterSeriesColor, True, DataSourceUpdateMode.OnPropertyChanged)
+        HyperbolicCurveLineStylePickerButton.DataBindings.Add("CustomLineStyle", HyperbolicChart, HyperbolaChart.PI_HYPERBOLA_SERIES_LINE_STYLE, True, DataSourceUpdateMode.OnPropertyChanged)
+        PatternBurdenLineStylePickerButton.DataBindings.Add("CustomLineStyle", HyperbolicChart, HyperbolaChart.PI_PATTERN_BURDEN_SERIES_LINE_STYLE, True, DataSourceUpdateMode.OnPropertyChanged)
+        AsymptoteLineStylePickerButton.DataBindings.Add("CustomLineStyle", HyperbolicChart, HyperbolaChart.PI_ASYMPTOTE_SERIES_LINE_STYLE, True, DataSourceUpdateMode.OnPropertyChanged)
+        BlastRadiusLineStylePickerButton1.DataBindings.Add("CustomLineStyle", HyperbolicChart, HyperbolaChart.PI_BLAST_RADIUS_SERIES_LINE_STYLE, True, DataSourceUpdateMode.OnPropertyChanged)
+        AVertexColorPickerButton.DataBindings.Add("CustomColor", HyperbolicChart, HyperbolaChart.PI_AVAL_POINT_COLOR, True, DataSourceUpdateMode.OnPropertyChanged)
+        BVertexColorPickerButton.DataBindings.Add("CustomColor", HyperbolicChart, HyperbolaChart.PI_BVAL_POINT_COLOR, True, DataSourceUpdateMode.OnPropertyChanged)
+        FocusPointColorPickerButton1.DataBindings.Add("CustomColor", HyperbolicChart, HyperbolaChart.PI_FOCUS_POINT_COLOR, True, DataSourceUpdateMode.OnPropertyChanged)
+        BoreholeColorPickerButton.DataBindings.Add("CustomColor", HyperbolicChart, HyperbolaChart.PI_BOREHOLE_WALL_POINT_COLOR, True, DataSourceUpdateMode.OnPropertyChanged)
 
         'Hyperbola chart with double vertical axis
-        BreakAreaFillColorPickerButton3.DataBindings.Add("CustomColor", HyperbolicChart, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_HyperbolicBreakAreaColor, True, DataSourceUpdateMode.OnPropertyChanged)
+        BreakAreaFillColorPickerButton3.DataBindings.Add("CustomColor", HyperbolicChart, HyperbolaChart.PI_FILL_HYPERBOLIC_AREA_COLOR, True, DataSourceUpdateMode.OnPropertyChanged)
         ' These two check boxes write to HyperbolicChart, while chk_show_minor_grid_lines further
         ' down writes to the double-log chart.
-        chk_show_legend.DataBindings.Add("Checked", HyperbolicChart, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_ShowLegend, True, DataSourceUpdateMode.OnPropertyChanged)
-        chk_MinorGridlines.DataBindings.Add("Checked", HyperbolicChart, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_ShowMinorGridLines, True, DataSourceUpdateMode.OnPropertyChanged)
+        chk_show_legend.DataBindings.Add("Checked", HyperbolicChart, HyperbolaChart.PI_SHOW_LEGEND, True, DataSourceUpdateMode.OnPropertyChanged)
+        chk_MinorGridlines.DataBindings.Add("Checked", HyperbolicChart, HyperbolaChart.PI_SHOW_MINOR_GRIDLINES, True, DataSourceUpdateMode.OnPropertyChanged)
 
 
-        chk_show_b_vertices.DataBindings.Add("Checked", HyperbolicChart, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_ShowBValuedPoints, True, DataSourceUpdateMode.OnPropertyChanged)
-        chk_show_focus_point.DataBindings.Add("Checked", HyperbolicChart, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_ShowFocusPoints, True, DataSourceUpdateMode.OnPropertyChanged)
+        chk_show_b_vertices.DataBindings.Add("Checked", HyperbolicChart, HyperbolaChart.PI_SHOW_B_VALUE_VERTICES, True, DataSourceUpdateMode.OnPropertyChanged)
+        chk_show_focus_point.DataBindings.Add("Checked", HyperbolicChart, HyperbolaChart.PI_SHOW_FOCUS_POINT, True, DataSourceUpdateMode.OnPropertyChanged)
 
         ' datapoints
-        chk_show_dts.DataBindings.Add("Checked", DoubleLogNonHyperbolicChartDataFitting, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_ShowDTSDataPoints, True, DataSourceUpdateMode.OnPropertyChanged)
-        chk_show_dcs.DataBindings.Add("Checked", DoubleLogNonHyperbolicChartDataFitting, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_ShowDCSDataPoints, True, DataSourceUpdateMode.OnPropertyChanged)
-        chk_bx_tooltip_hyperbola.DataBindings.Add("Checked", HyperbolicChart, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_ShowTooltipForHyperbolaPatternBurdenAsymptote, True, DataSourceUpdateMode.OnPropertyChanged)
-        chk_bx_tooltip_reflection.DataBindings.Add("Checked", DoubleLogNonHyperbolicChartDataFitting, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_ShowTooltipForHyperbolaPatternBurdenAsymptote, True, DataSourceUpdateMode.OnPropertyChanged)
+        chk_show_dts.DataBindings.Add("Checked", DoubleLogNonHyperbolicChartDataFitting, DoubleLogChartControl.PI_SHOW_DTS, True, DataSourceUpdateMode.OnPropertyChanged)
+        chk_show_dcs.DataBindings.Add("Checked", DoubleLogNonHyperbolicChartDataFitting, DoubleLogChartControl.PI_SHOW_DCS, True, DataSourceUpdateMode.OnPropertyChanged)
+        chk_bx_tooltip_hyperbola.DataBindings.Add("Checked", HyperbolicChart, HyperbolaChart.PI_IS_TOOLTIP_ON, True, DataSourceUpdateMode.OnPropertyChanged)
+        chk_bx_tooltip_reflection.DataBindings.Add("Checked", DoubleLogNonHyperbolicChartDataFitting, DoubleLogChartControl.PI_IS_TOOLTIP_ON, True, DataSourceUpdateMode.OnPropertyChanged)
 
         ' e-series
-        chk_show_data_legend.DataBindings.Add("Checked", DoubleLogNonHyperbolicChartDataFitting, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_ShowAPFArrows, True, DataSourceUpdateMode.OnPropertyChanged)
-        chk_show_minor_grid_lines.DataBindings.Add("Checked", DoubleLogNonHyperbolicChartDataFitting, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_ShowMinorGridLines, True, DataSourceUpdateMode.OnPropertyChanged)
+        chk_show_data_legend.DataBindings.Add("Checked", DoubleLogNonHyperbolicChartDataFitting, DoubleLogChartControl.PI_SHOW_LEGEND1, True, DataSourceUpdateMode.OnPropertyChanged)
+        chk_show_minor_grid_lines.DataBindings.Add("Checked", DoubleLogNonHyperbolicChartDataFitting, DoubleLogChartControl.PI_SHOW_MINOR_GRIDLINES, True, DataSourceUpdateMode.OnPropertyChanged)
 
-        chk_transparent_marker_legend.DataBindings.Add("Checked", DoubleLogNonHyperbolicChartDataFitting, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_TransparentLegends, True, DataSourceUpdateMode.OnPropertyChanged)
-        chk_show_marker_legend.DataBindings.Add("Checked", DoubleLogNonHyperbolicChartDataFitting, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_ShowLegend2, True, DataSourceUpdateMode.OnPropertyChanged)
+        chk_transparent_marker_legend.DataBindings.Add("Checked", DoubleLogNonHyperbolicChartDataFitting, DoubleLogChartControl.PI_LEGENDS_TRANSPARENT, True, DataSourceUpdateMode.OnPropertyChanged)
+        chk_show_marker_legend.DataBindings.Add("Checked", DoubleLogNonHyperbolicChartDataFitting, DoubleLogChartControl.PI_SHOW_LEGEND2, True, DataSourceUpdateMode.OnPropertyChanged)
         ' The original reflection point colour is bound here and saved separately in
         ' SaveChartSamples as a Color value.
-        OriginalReflectionPointSelectedColorPickerButton.DataBindings.Add("CustomColor", DoubleLogNonHyperbolicChartDataFitting, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_OriginalReflectionPointSeriesColor, True, DataSourceUpdateMode.OnPropertyChanged)
-        chk_show_sts.DataBindings.Add("Checked", DoubleLogNonHyperbolicChartDataFitting, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_ShowSTSDataLine, True, DataSourceUpdateMode.OnPropertyChanged)
-        chk_show_scs.DataBindings.Add("Checked", DoubleLogNonHyperbolicChartDataFitting, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_ShowSCSDataLine, True, DataSourceUpdateMode.OnPropertyChanged)
+        OriginalReflectionPointSelectedColorPickerButton.DataBindings.Add("CustomColor", DoubleLogNonHyperbolicChartDataFitting, DoubleLogChartControl.PI_ORIG_REFLECT_SERIES_COLOR, True, DataSourceUpdateMode.OnPropertyChanged)
+        chk_show_sts.DataBindings.Add("Checked", DoubleLogNonHyperbolicChartDataFitting, DoubleLogChartControl.PI_SHOW_STS, True, DataSourceUpdateMode.OnPropertyChanged)
+        chk_show_scs.DataBindings.Add("Checked", DoubleLogNonHyperbolicChartDataFitting, DoubleLogChartControl.PI_SHOW_SCS, True, DataSourceUpdateMode.OnPropertyChanged)
 
         ' The break area display, its fill and its text style all bind to HyperbolicChart.
-        chk_show_break_area.DataBindings.Add("Checked", HyperbolicChart, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_ShowHyperbolicBreakArea, True, DataSourceUpdateMode.OnPropertyChanged)
-        chk_fill_break_area.DataBindings.Add("Checked", HyperbolicChart, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_FillHyperbolicBreakArea, True, DataSourceUpdateMode.OnPropertyChanged)
-        BreakAreaFontTextStylePickerButton2.DataBindings.Add("CustomFontStyle", HyperbolicChart, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_HyperbolicBreakAreaTextStyle, True, DataSourceUpdateMode.OnPropertyChanged)
+        chk_show_break_area.DataBindings.Add("Checked", HyperbolicChart, HyperbolaChart.PI_SHOW_HOW_HYPERBOLIC_BREAK_AREA, True, DataSourceUpdateMode.OnPropertyChanged)
+        chk_fill_break_area.DataBindings.Add("Checked", HyperbolicChart, HyperbolaChart.PI_FILL_HYPERBOLIC_AREA, True, DataSourceUpdateMode.OnPropertyChanged)
+        BreakAreaFontTextStylePickerButton2.DataBindings.Add("CustomFontStyle", HyperbolicChart, HyperbolaChart.PI_HYPERBOLIC_AREA_ANNOTATION_TEXT_STYLE, True, DataSourceUpdateMode.OnPropertyChanged)
 
         ' The x minimum is pushed to the chart on every value change, so each intermediate value
         ' typed into the input is applied to the axis as it is entered.
-        di_x_min.DataBindings.Add("InputValue", HyperbolicChart, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_XMin, True, DataSourceUpdateMode.OnPropertyChanged)
+        di_x_min.DataBindings.Add("InputValue", HyperbolicChart, HyperbolaChart.PI_X_MIN, True, DataSourceUpdateMode.OnPropertyChanged)
 
-        AttenuationCurveLineStylePickerButton.DataBindings.Add("CustomLineStyle", DoubleLogNonHyperbolicChartDataFitting, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_AttenuationCurveLineStyle, True, DataSourceUpdateMode.OnPropertyChanged)
-        ReflectionLineStylePickerButton.DataBindings.Add("CustomLineStyle", DoubleLogNonHyperbolicChartDataFitting, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_ReflectionTopEnvelopeLineStyle, True, DataSourceUpdateMode.OnPropertyChanged)
-        DCSLineStylePickerButton.DataBindings.Add("CustomLineStyle", DoubleLogNonHyperbolicChartDataFitting, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_RadialDistanceSeriesLineStyle, True, DataSourceUpdateMode.OnPropertyChanged)
-        SCSLineStylePickerButton.DataBindings.Add("CustomLineStyle", DoubleLogNonHyperbolicChartDataFitting, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_SingleChargeTSeriesLineStyle, True, DataSourceUpdateMode.OnPropertyChanged)
-        DTSLineStylePickerButton.DataBindings.Add("CustomLineStyle", DoubleLogNonHyperbolicChartDataFitting, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_DeckTSeriesLineStyle, True, DataSourceUpdateMode.OnPropertyChanged)
-        STSLineStylePickerButton.DataBindings.Add("CustomLineStyle", DoubleLogNonHyperbolicChartDataFitting, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_SingleTubeTSeriesLineStyle, True, DataSourceUpdateMode.OnPropertyChanged)
-        BoreholeLineStylePickerButton.DataBindings.Add("CustomLineStyle", DoubleLogNonHyperbolicChartDataFitting, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_BoreholeWallSeriesLineStyle, True, DataSourceUpdateMode.OnPropertyChanged)
-        FreeFaceLineStylePickerButton.DataBindings.Add("CustomLineStyle", DoubleLogNonHyperbolicChartDataFitting, DoubleLogNonHyperbolicChartDataFitting.PropertyNamesDoubleLogChart.F_FreeFaceSeriesLineStyle, True, DataSourceUpdateMode.OnPropertyChanged)
+        AttenuationCurveLineStylePickerButton.DataBindings.Add("CustomLineStyle", DoubleLogNonHyperbolicChartDataFitting, DoubleLogChartControl.PI_FIT_SERIES_LINE_STYLE, True, DataSourceUpdateMode.OnPropertyChanged)
+        ReflectionLineStylePickerButton.DataBindings.Add("CustomLineStyle", DoubleLogNonHyperbolicChartDataFitting, DoubleLogChartControl.PI_REFLECTED_FIT_SERIES_LINE_STYLE, True, DataSourceUpdateMode.OnPropertyChanged)
+        DCSLineStylePickerButton.DataBindings.Add("CustomLineStyle", DoubleLogNonHyperbolicChartDataFitting, DoubleLogChartControl.PI_DCS_SERIES_LINE_STYLE, True, DataSourceUpdateMode.OnPropertyChanged)
+        SCSLineStylePickerButton.DataBindings.Add("CustomLineStyle", DoubleLogNonHyperbolicChartDataFitting, DoubleLogChartControl.PI_SCS_SERIES_LINE_STYLE, True, DataSourceUpdateMode.OnPropertyChanged)
+        DTSLineStylePickerButton.DataBindings.Add("CustomLineStyle", DoubleLogNonHyperbolicChartDataFitting, DoubleLogChartControl.PI_DTS_SERIES_LINE_STYLE, True, DataSourceUpdateMode.OnPropertyChanged)
+        STSLineStylePickerButton.DataBindings.Add("CustomLineStyle", DoubleLogNonHyperbolicChartDataFitting, DoubleLogChartControl.PI_STS_SERIES_LINE_STYLE, True, DataSourceUpdateMode.OnPropertyChanged)
+        BoreholeLineStylePickerButton.DataBindings.Add("CustomLineStyle", DoubleLogNonHyperbolicChartDataFitting, DoubleLogChartControl.PI_BOREHOLE_WALL_SERIES_LINE_STYLE, True, DataSourceUpdateMode.OnPropertyChanged)
+        FreeFaceLineStylePickerButton.DataBindings.Add("CustomLineStyle", DoubleLogNonHyperbolicChartDataFitting, DoubleLogChartControl.PI_FREE_FACE_LINE_STYLE, True, DataSourceUpdateMode.OnPropertyChanged)
 
     End Sub
 

@@ -113,63 +113,63 @@ Partial Public Class HyperbolicChartOptionsForm
     ''' </summary>
     Protected Overrides Sub OnFormClosing(ByVal e As System.Windows.Forms.FormClosingEventArgs)
         If Me.DialogResult <> Windows.Forms.DialogResult.OK Then
-            Me.ReflectionChartOriginalDataset.LineStyleFitSeries = Me.fit_series_linestyle
-            Me.ReflectionChartOriginalDataset.LineStyleReflectedFitSeries = Me.reflected_fit_series_linestyle
-            Me.ReflectionChartOriginalDataset.LineStyleAltFitSeries = Me.linestyle_alt_fit_series
-            Me.ReflectionChartOriginalDataset.LineStyleDCSSeries = Me.dcs_series_linestyle
-            Me.ReflectionChartOriginalDataset.LineStyleSCSSeries = Me.scs_series_linestyle
-            Me.ReflectionChartOriginalDataset.LineStyleDTSSeries = Me.dts_series_linestyle
-            Me.ReflectionChartOriginalDataset.LineStyleSTSSeries = Me.sts_series_linestyle
-            Me.ReflectionChartOriginalDataset.LineStyleBoreholeWallSeries = Me.borehole_wall_linestyle
-            Me.ReflectionChartOriginalDataset.LineStyleFreeFaceSeries = Me.free_face_linestyle
+            Me.DoubleLogNonHyperbolicChartDataFitting.LineStyleFitSeries = Me._saved_regression_fit_limit_line
+            Me.DoubleLogNonHyperbolicChartDataFitting.LineStyleReflectedFitSeries = Me._saved_reflected_side_envelope_limit_line
+            Me.DoubleLogNonHyperbolicChartDataFitting.LineStyleAltFitSeries = Me._saved_alternative_failure_limit_line
+            Me.DoubleLogNonHyperbolicChartDataFitting.LineStyleDCSSeries = Me._saved_internal_projection_dcs_limit_line
+            Me.DoubleLogNonHyperbolicChartDataFitting.LineStyleSCSSeries = Me._saved_internal_projection_scs_limit_line
+            Me.DoubleLogNonHyperbolicChartDataFitting.LineStyleDTSSeries = Me._saved_internal_projection_dts_limit_line
+            Me.DoubleLogNonHyperbolicChartDataFitting.LineStyleSTSSeries = Me._saved_internal_projection_sts_limit_line
+            Me.DoubleLogNonHyperbolicChartDataFitting.LineStyleBoreholeWallSeries = Me._saved_internal_projection_borehole_wall_limit_line
+            Me.DoubleLogNonHyperbolicChartDataFitting.LineStyleFreeFaceSeries = Me._saved_internal_projection_free_face_limit_line
 
-            Me.ReflectionChartOriginalDataset.UseAxisCommaFormatting = Me.x_axis_comma_formatting
+            Me.DoubleLogNonHyperbolicChartDataFitting.UseAxisCommaFormatting = Me._saved_internal_projection_x_commas
 
-            Me.ReflectionChartOriginalDataset.ShowLegend1 = Me.show_fit_equation_option
-            Me.ReflectionChartOriginalDataset.ShowLegend2 = Me.show_reflected_fit_equation_option
-            Me.ReflectionChartOriginalDataset.DisplayBaseUnits = Me.display_base_units_option
-            Me.ReflectionChartOriginalDataset.ShowMinorGridlines = Me.show_minor_gridlines_option
-            Me.ReflectionChartOriginalDataset.LegendsTransparent = Me.show_legend_option
-            Me.ReflectionChartOriginalDataset.XMin = Me.x_axis_minimum
-            Me.ReflectionChartOriginalDataset.XMax = Me.x_axis_maximum
-            Me.ReflectionChartOriginalDataset.YMin = Me.y_axis_minimum
-            Me.ReflectionChartOriginalDataset.YMax = Me.y_axis_maximum
-            Me.ReflectionChartOriginalDataset.LineStylePredictedFitSeries = Me.linestyle_predicted_fit_series
+            Me.DoubleLogNonHyperbolicChartDataFitting.ShowLegend1 = Me._saved_internal_projection_show_legend1
+            Me.DoubleLogNonHyperbolicChartDataFitting.ShowLegend2 = Me._saved_internal_projection_show_legend2
+            Me.DoubleLogNonHyperbolicChartDataFitting.DisplayBaseUnits = Me._saved_internal_projection_display_base_units
+            Me.DoubleLogNonHyperbolicChartDataFitting.ShowMinorGridlines = Me._saved_internal_projection_show_minor_gridlines
+            Me.DoubleLogNonHyperbolicChartDataFitting.LegendsTransparent = Me._saved_internal_projection_legends_transparent
+            Me.DoubleLogNonHyperbolicChartDataFitting.XMin = Me._saved_internal_projection_x_min
+            Me.DoubleLogNonHyperbolicChartDataFitting.XMax = Me._saved_internal_projection_x_max
+            Me.DoubleLogNonHyperbolicChartDataFitting.YMin = Me._saved_y_min_projection
+            Me.DoubleLogNonHyperbolicChartDataFitting.YMax = Me._saved_y_max_projection
+            Me.DoubleLogNonHyperbolicChartDataFitting.LineStylePredictedFitSeries = Me._saved_internal_projection_predicted_fit_series_limit_line
 
-            Me.ReflectionChartOriginalDataset.DataPointColor = Me.data_point_color
-            Me.ReflectionChartOriginalDataset.SelectedPointColor = Me.selected_point_color
-            Me.ReflectionChartOriginalDataset.OriginalReflectionPointSeriesColor = Me.original_reflection_point_series_color
+            Me.DoubleLogNonHyperbolicChartDataFitting.DataPointColor = Me._saved_backgroud_data_point_color
+            Me.DoubleLogNonHyperbolicChartDataFitting.SelectedPointColor = Me._saved_selected_data_point_color
+            Me.DoubleLogNonHyperbolicChartDataFitting.OriginalReflectionPointSeriesColor = Me._saved_original_reflection_point_series_color
 
-            Me.HyperbolicChart.LineStyleHyperbolaSeries = Me.linestyle_hyperbola_series
-            Me.HyperbolicChart.LineStylePatternBurdenSeries = Me.linestyle_pattern_burden_series
-            Me.HyperbolicChart.LineStyleAsymptoteSeries = Me.linestyle_asymptote_series
+            Me.HyperbolicChart.LineStyleHyperbolaSeries = Me._saved_hyperbola_series_limit_line
+            Me.HyperbolicChart.LineStylePatternBurdenSeries = Me._saved_pattern_burden_series_limit_line
+            Me.HyperbolicChart.LineStyleAsymptoteSeries = Me._saved_asymptote_series_limit_line
 
-            Me.HyperbolicChart.AValPointColor = Me.a_value_point_color
-            Me.HyperbolicChart.BValPointColor = Me.b_value_point_color
+            Me.HyperbolicChart.AValPointColor = Me._saved_a_val_point_color
+            Me.HyperbolicChart.BValPointColor = Me._saved_b_val_point_color
 
-            Me.HyperbolicChart.FocusPointColor = Me.focus_point_color
-            Me.HyperbolicChart.BoreholeWallPointColor = Me.borehole_wall_point_color
+            Me.HyperbolicChart.FocusPointColor = Me._saved_focus_point_color
+            Me.HyperbolicChart.BoreholeWallPointColor = Me._saved_borehole_wall_point_color
 
-            Me.HyperbolicChart.FillHyperbolicAreaColor = Me.fill_hyperbolic_area_color
-            Me.HyperbolicChart.ShowLegend = Me.show_legend
-            Me.HyperbolicChart.ShowMinorGridlines = Me.show_minor_gridlines
-            Me.HyperbolicChart.DisplayBaseUnits = Me.display_base_units
+            Me.HyperbolicChart.FillHyperbolicAreaColor = Me._saved_fill_hyperbolic_area_color
+            Me.HyperbolicChart.ShowLegend = Me._saved_show_legend_for_hyperbolas
+            Me.HyperbolicChart.ShowMinorGridlines = Me._saved_hyperbolic_show_minor_gridlines
+            Me.HyperbolicChart.DisplayBaseUnits = Me._saved_hyperbolic_display_base_units
 
-            Me.HyperbolicChart.ShowBValueVertices = Me.show_b_value_vertices
-            Me.HyperbolicChart.ShowFocusPoint = Me.show_focus_point
-            Me.HyperbolicChart.ShowHyperbolicBreakArea = Me.show_hyperbolic_break_area
-            Me.HyperbolicChart.FillHyperbolicArea = Me.fill_hyperbolic_area
+            Me.HyperbolicChart.ShowBValueVertices = Me._saved_show_b_value_vertices
+            Me.HyperbolicChart.ShowFocusPoint = Me._saved_show_focus_point
+            Me.HyperbolicChart.ShowHyperbolicBreakArea = Me._saved_show_hyperbolic_break_area
+            Me.HyperbolicChart.FillHyperbolicArea = Me._saved_fill_hyperbolas_checked
 
-            Me.HyperbolicChart.LineStyleHyperbolicLengthSeries = Me.linestyle_hyperbolic_length_series
+            Me.HyperbolicChart.LineStyleHyperbolicLengthSeries = Me._saved_internal_projection_hyperbolas
 
             ' The bottom limit is always the negative of the top one, so the restored range
             ' stays symmetric about zero.
-            Me.HyperbolicChart.YMax = Me.y_axis_limits
-            Me.HyperbolicChart.YMin = -Me.y_axis_limits
-            Me.HyperbolicChart.XMin = Me.x_axis_min
-            Me.HyperbolicChart.XMax = Me.x_axis_max
+            Me.HyperbolicChart.YMax = Me._saved_y_max_internal
+            Me.HyperbolicChart.YMin = -Me._saved_y_max_internal
+            Me.HyperbolicChart.XMin = Me._saved_x_min_internal
+            Me.HyperbolicChart.XMax = Me._saved_x_max_internal
 
-            Me.HyperbolicChart.MaintainAspectRatio = Me.maintain_aspect_ratio
+            Me.HyperbolicChart.MaintainAspectRatio = Me._saved_y_axis_maintain_aspect_ratio
         End If
 
         ' The base call runs on every close, whether or not the settings were restored.

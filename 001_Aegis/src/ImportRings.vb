@@ -22,6 +22,13 @@ Public Class ImportRings
     Private isMetric As Boolean
     Private currentExplosive As Explosive
 
+    ''' <summary>Rings read from a file into the scenario; owner parents the dialogs.</summary>
+    Public Sub New(ByVal settings As GlobalSettings, ByVal scenario As Scenario, ByVal owner As Control)
+        Me.settings = settings
+        importScenario = scenario
+        ownerControl = owner
+    End Sub
+
 
     Private Function ImportFile(ByVal path As String, ByVal newMetric As Boolean) As Dialogs.CustomActionResult
         Me.filePath = path

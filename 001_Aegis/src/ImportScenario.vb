@@ -41,10 +41,10 @@ Public Class ImportScenario
                 'Clean up data after loading project, so as not to overwrite the data being imported.
                 If Not mProject Is Nothing Then mProject.ActiveScenario = Nothing
             Catch ex As NewerReleaseOfAegisException
-                CustomMessageBox.ShowOk(Me, Common.str_Failed_to_open_project, String.Format(Common.str_Project_saved_in_newer_version_of_Aegis, ex.ReleaseName), MessageType.Error)
+                CustomMessageBox.ShowOk(Me, calmeZo.GlobalResources.Localizable.Common.str_Failed_to_open_project, String.Format(calmeZo.GlobalResources.Localizable.Common.str_Project_saved_in_newer_version_of_Aegis, ex.ReleaseName), MessageType.Error)
                 Exit Sub
             Catch ex As VersionReadNotSupportedException
-                CustomMessageBox.ShowOk(Me, Common.str_Failed_to_open_project, String.Format(Common.str_Unsupported_version, ex.ObjectName, ex.VersionRead), MessageType.Error)
+                CustomMessageBox.ShowOk(Me, calmeZo.GlobalResources.Localizable.Common.str_Failed_to_open_project, String.Format(calmeZo.GlobalResources.Localizable.Common.str_Unsupported_version, ex.ObjectName, ex.VersionRead), MessageType.Error)
                 Exit Sub
             Catch ex As Exception
                 MessageBox.Show(String.Format("{0}{1}{2}", My.Resources.UI_Strings.str_There_was_problem_loading_the_project, System.Environment.NewLine, ex.Message), _

@@ -139,29 +139,29 @@ Public Class InactiveComparisonMeshNode
             If _mesh IsNot Nothing Then
                 Select Case _mesh.Type
                     Case AegisMesh.MeshType.Contact
-                        Return MeshTypeValues.Contact
+                        Return MeshTypeValues.OreContacts
                     Case AegisMesh.MeshType.StopeOutline
-                        Return MeshTypeValues.StopeOutline
+                        Return MeshTypeValues.StopeOutlines
                     Case AegisMesh.MeshType.Void
-                        Return MeshTypeValues.Void
+                        Return MeshTypeValues.Voids
                     Case Else
-                        Return MeshTypeValues.Generic
+                        Return MeshTypeValues.Unspecified
                 End Select
             End If
-            Return MeshTypeValues.Generic
+            Return MeshTypeValues.Unspecified
         End Get
         Set(ByVal value As MeshTypeValues)
             ' Generic and any unlisted value are stored as Unspecified. When there is no mesh,
             ' the chosen type is dropped.
             Dim newType As AegisMesh.MeshType = AegisMesh.MeshType.Unspecified
             Select Case value
-                Case MeshTypeValues.Contact
+                Case MeshTypeValues.OreContacts
                     newType = AegisMesh.MeshType.Contact
-                Case MeshTypeValues.StopeOutline
+                Case MeshTypeValues.StopeOutlines
                     newType = AegisMesh.MeshType.StopeOutline
-                Case MeshTypeValues.Void
+                Case MeshTypeValues.Voids
                     newType = AegisMesh.MeshType.Void
-                Case MeshTypeValues.Generic
+                Case MeshTypeValues.Unspecified
                     newType = AegisMesh.MeshType.Unspecified
             End Select
 
@@ -173,7 +173,7 @@ Public Class InactiveComparisonMeshNode
 
     Public Overrides ReadOnly Property Status As ProjectTree.NodeClass.AbstractProjectTreeNode.StatusTypes
         Get
-            Return StatusTypes.Normal
+            Return StatusTypes.NoStatus
         End Get
     End Property
 

@@ -12,7 +12,7 @@ Imports UUBase.FragmentationCalculation
 
 Public Class IsosurfaceForm
 
-    Private _global As AegisGlobal
+    Private _global As GlobalSettings
     Private _viewportControl As CADViewportControl
     Private _blast As Blast
 
@@ -42,7 +42,7 @@ Public Class IsosurfaceForm
     Private _progressInfoText As String
     Private _progressInfoValue As Integer
 
-    Public Sub New(globalData As AegisGlobal, viewportControl As CADViewportControl, currentBlast As Blast)
+    Public Sub New(globalData As GlobalSettings, viewportControl As CADViewportControl, currentBlast As Blast)
 
         ' Dieser Aufruf ist für den Designer erforderlich.
         InitializeComponent()
@@ -103,7 +103,37 @@ Public Class IsosurfaceForm
 
 #Region "Events and Delegates"
 
-    Private Sub IsosurfaceForm_Shown(sender As Object, e As EventArgs)
+    ''' <summary>
+    ''' The iso-distance, resolution and colour the window had when last closed with OK (kept in
+    ''' the settings' string map under the window's name); the colour of the blast's break mesh
+    ''' when none was kept.
+    ''' </summary>
+    Private Sub InitializeProperties(form As Form, blast As Blast)
+        _isoDistancePropertyName = form.Name & "." & ISO_DISTANCE_PROPERTY_IDENTIFIER
+        _resolutionPropertyName = form.Name & "." & RESOLUTION_PROPERTY_IDENTIFIER
+        _colorRPropertyName = form.Name & "." & COLOR_PROPERTY_IDENTIFIER & ".R"
+        _colorGPropertyName = form.Name & "." & COLOR_PROPERTY_IDENTIFIER & ".G"
+        _colorBPropertyName = form.Name & "." & COLOR_PROPERTY_IDENTIFIER & ".B"
+
+        Dim stored As String = Nothing
+        Dim number As Double
+        If _global.StringMap.TryGetValue(_isoDistancePropertyName, stored) AndAlso Double.TryParse(stored, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, number) Then
+            IsoDistance = number
+        End If
+        If _global.StringMap.TryGetValue(_resolutionPropertyName, stored) AndAlso Double.TryParse(stored, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, number) Then
+            Resolution = number
+        End If
+        Dim r, g, b As Byte
+        If _global.StringMap.TryGetValue(_colorRPropertyName, stored) AndAlso Byte.TryParse(stored, r) AndAlso
+           _global.StringMap.TryGetValue(_colorGPropertyName, stored) AndAlso Byte.TryParse(stored, g) AndAlso
+           _global.StringMap.TryGetValue(_colorBPropertyName, stored) AndAlso Byte.TryParse(stored, b) Then
+            Color = System.Drawing.Color.FromArgb(r, g, b)
+        ElseIf blast?.BreakMesh IsNot Nothing Then
+            Color = blast.BreakMesh.Color
+        End If
+    End Sub
+
+    Private Sub IsosurfaceForm_Shown(sender As Object, e As EventArgs) Handles Me.Shown
 
         InitializeProperties(Me, _blast)
 
@@ -167,7 +197,7 @@ Public Class IsosurfaceForm
         Resolution = resolutionUnitNumericDisplayTextbox.Value
     End Sub
 
-    Private Sub IsosurfaceForm_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub IsosurfaceForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Runs on every close, including after OK and Abort, and stops any running computation
         ' before the break mesh is restored.
         OnOperationCancelling(My.Resources.UI_Strings.str_Cancelling_Operation)

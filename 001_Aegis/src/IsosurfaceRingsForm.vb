@@ -117,6 +117,41 @@ Public Class IsosurfaceRingsForm
 
 #End Region
 
+#Region "Construction"
+    ''' <summary>The iso-surface about the holes (or charges) of every ring of the ring set, grouped under the ring set's name.</summary>
+    Public Sub New(globalSettings As GlobalSettings, ringSet As RingSet)
+        Me.New(globalSettings, ringSet.RingEntities.ToList(), ringSet.ID, True)
+    End Sub
+
+    ''' <summary>The iso-surface about the holes (or charges) of one ring.</summary>
+    Public Sub New(globalSettings As GlobalSettings, ring As RingEntity)
+        Me.New(globalSettings, New List(Of RingEntity) From {ring}, ring.Id, False)
+    End Sub
+
+    Private Sub New(globalSettings As GlobalSettings, rings As List(Of RingEntity), name As String, addGroupName As Boolean)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _ringName = name
+        _groupName = name
+        _addGroupName = addGroupName
+        Dim holes As List(Of Hole) = rings.Where(Function(r) r IsNot Nothing AndAlso r.Ring IsNot Nothing).SelectMany(Function(r) r.Ring.Holes).ToList()
+        _ringSegments = holes.Select(Function(h) New LineSegment(h.Collar, h.Toe)).ToList()
+        _chargeSegments = holes.SelectMany(Function(h) h.Charges).Select(Function(c) New LineSegment(c.collar, c.toe)).ToList()
+        ' The values kept with OK, under this window's name.
+        _isoDistanceRemembering = Name & "." & ISO_DISTANCE_PROPERTY_IDENTIFIER
+        _resolutionRemembering = Name & "." & RESOLUTION_PROPERTY_IDENTIFIER
+        _colorRRemembering = Name & "." & COLOR_PROPERTY_IDENTIFIER & ".R"
+        _colorGRemembering = Name & "." & COLOR_PROPERTY_IDENTIFIER & ".G"
+        _colorBRemembering = Name & "." & COLOR_PROPERTY_IDENTIFIER & ".B"
+        _useChargesRemembering = Name & "." & USECHARGES_PROPERTY_IDENTIFIER
+        LoadSettings()
+        AddHandler Shown, AddressOf IsosurfaceRingsForm_Shown
+        AddHandler FormClosing, AddressOf IsoSurfaceRingsForm_FormClosing
+        AddHandler FormClosed, AddressOf IsosurfaceRingsForm_Closed
+        AddHandler MyBase.HelpButtonClicked, AddressOf Me.HelpButtonClicked
+    End Sub
+#End Region
+
 #Region "Event Handlers"
     Private Sub IsosurfaceRingsForm_Shown(sender As Object, e As EventArgs)
         ' UpdateIsosurface exits early until this flag is set. The property assignments in
@@ -179,10 +214,10 @@ Public Class IsosurfaceRingsForm
         ID = e.HRef
 
         ' Only the two IDs placed in the warning message are handled. Any other link is ignored.
-        If ID = calmeZoAegisHelp.MainHelpIDAegis.IDH_TOPIC_WIREFRAME_ISSUES Then
+        If ID = TopicIds.HelpTopicIds.IDH_TOPIC_WIREFRAME_ISSUES Then
             'global context help
             AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_WIREFRAME_ISSUES)
-        ElseIf ID = calmeZoAegisHelp.MainHelpIDAegis.IDH_TOPIC_INVALID_MESH Then
+        ElseIf ID = TopicIds.HelpTopicIds.IDH_TOPIC_INVALID_MESH Then
             Dim meshForm As New MeshPropertiesForm(_global, _invalidMeshes, My.Resources.UI_Strings.str_Invalid_Meshes)
             meshForm.Show(Me)
         Else
@@ -230,7 +265,7 @@ Public Class IsosurfaceRingsForm
         Me.okButton.Enabled = False
         ' The two help IDs become link targets in the message. WarningLabel_LinkClicked matches
         ' clicks against these same IDs.
-        WarningLabel.Message = String.Format(My.Resources.UI_Strings.str_Isosurface_may_be_inaccurate_due_to_an, calmeZoAegisHelp.MainHelpIDAegis.IDH_TOPIC_INVALID_MESH, calmeZoAegisHelp.MainHelpIDAegis.IDH_TOPIC_WIREFRAME_ISSUES)
+        WarningLabel.Message = String.Format(My.Resources.UI_Strings.str_Isosurface_may_be_inaccurate_due_to_an, TopicIds.HelpTopicIds.IDH_TOPIC_INVALID_MESH, TopicIds.HelpTopicIds.IDH_TOPIC_WIREFRAME_ISSUES)
 
         Application.DoEvents()
     End Sub

@@ -44,6 +44,19 @@ Public Class LegendForm
     End Structure
 #End Region
 
+    ''' <summary>
+    ''' Edits a copy of the settings' legend (a new legend when Nothing); OK puts the copy in the
+    ''' legend's place, or adds it.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, legend As Legend)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _LegendIndex = If(legend Is Nothing, -1, globalSettings.Legends.IndexOf(legend))
+        _Legend = If(legend Is Nothing, New Legend(), legend.Clone())
+        InitSuperGrid()
+        BindTrailingZeroButton()
+    End Sub
+
     Private Sub AddNewEntryButton_Click(sender As System.Object, e As System.EventArgs) Handles AddNewEntryButton.Click
         'do not call legend grid selected row changed, unless we have selected a new row.
         Me.legendGrid2.PrimaryGrid.BeginDataUpdate()
@@ -205,7 +218,7 @@ Public Class LegendForm
         ' These overwrite the digits, trailing zeros and units set in the designer.
         legendGrid2.DisplayedDigits = 2
         legendGrid2.DisplayTrailingZeros = True
-        legendGrid2.Units = CalteNor.AwesomeGridEnumerations.GridUnits.Centimeters
+        legendGrid2.Units = CalteNor.AwesomeGridEnumerations.GridUnits.Metric
 
     End Sub
 

@@ -234,6 +234,25 @@ Public Class MeshFieldForm2
 
 #Region "Private Methods"
 
+    ''' <summary>
+    ''' The break mesh of the blast from its field, shown in the viewport; the blast's mesh and
+    ''' volumes as they are now come back unless OK is clicked.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, blast As Blast, viewport As UU_CAD.CADViewportControl, stateManager As StateManager)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _newMeshBreak = blast
+        _mainView = viewport
+        _stateManager = stateManager
+        _SyncContext = Threading.SynchronizationContext.Current
+        _originalBreakMesh = blast.BreakMesh
+        _originalOreVolume = blast.OreVolumeBroken
+        _originalHostRockVolume = blast.HostRockVolumeBroken
+        _originalPotentialVolumeErrors = blast.PotentialVolumeErrors
+        AddHandler Load, AddressOf MeshFieldWindow_Load
+        AddHandler FormClosing, AddressOf MeshFieldWindowFormClosing
+    End Sub
+
     Private Sub MeshFieldWindow_Load(sender As Object, e As EventArgs)
         ' AttachBlast runs even for an empty blast. Only the viewport enabling and the solve are
         ' skipped, and _formLoaded stays False so CalculateIsoValue does nothing.

@@ -8,8 +8,10 @@ Public Class MeshGroupNode
 
     Private _readonly As Boolean
 
-    Public Sub New()
-
+    Public Sub New(ByVal name As String, ByVal project As Project, ByVal isReadOnly As Boolean)
+        MyBase.New(name)
+        _project = project
+        _readonly = isReadOnly
     End Sub
 
     Public Shared ReadOnly EXPORT_COMMAND As String
@@ -152,11 +154,11 @@ Public Class MeshGroupNode
         Next
     End Sub
 
-    Public Overrides Property MeshType() As MeshTypeValues
+    Public Overrides Property MeshType() As MeshProjectTreeNode.MeshTypeValues
         Get
             Dim meshes = GetMeshes()
             If meshes.Count = 0 Then
-                Return MeshTypeValues.Unspecified
+                Return MeshProjectTreeNode.MeshTypeValues.Unspecified
             End If
 
             ' The group's type is read from the first mesh only. Later meshes may differ.
@@ -166,26 +168,26 @@ Public Class MeshGroupNode
 
             Select Case meshes(0).Type
                 Case AegisMesh.MeshType.Contact
-                    Return MeshTypeValues.Contact
+                    Return MeshProjectTreeNode.MeshTypeValues.OreContacts
                 Case AegisMesh.MeshType.StopeOutline
-                    Return MeshTypeValues.Stope
+                    Return MeshProjectTreeNode.MeshTypeValues.StopeOutlines
                 Case AegisMesh.MeshType.Void
-                    Return MeshTypeValues.Void
+                    Return MeshProjectTreeNode.MeshTypeValues.Voids
                 Case Else
-                    Return MeshTypeValues.Unspecified
+                    Return MeshProjectTreeNode.MeshTypeValues.Unspecified
             End Select
 
         End Get
-        Set(ByVal value As MeshTypeValues)
+        Set(ByVal value As MeshProjectTreeNode.MeshTypeValues)
             Dim meshType_ As AegisMesh.MeshType
-            Dim meshTypeValue As MeshTypeValues = value
+            Dim meshTypeValue As MeshProjectTreeNode.MeshTypeValues = value
 
             Select Case meshTypeValue
-                Case MeshTypeValues.Contact
+                Case MeshProjectTreeNode.MeshTypeValues.OreContacts
                     meshType_ = AegisMesh.MeshType.Contact
-                Case MeshTypeValues.Stope
+                Case MeshProjectTreeNode.MeshTypeValues.StopeOutlines
                     meshType_ = AegisMesh.MeshType.StopeOutline
-                Case MeshTypeValues.Void
+                Case MeshProjectTreeNode.MeshTypeValues.Voids
                     meshType_ = AegisMesh.MeshType.Void
                 Case Else
                     meshType_ = AegisMesh.MeshType.Unspecified

@@ -30,7 +30,7 @@ Public Class MeshNode
 
   Private Sub project_PropertyChanged(sender As Object, e As ComponentModel.PropertyChangedEventArgs)
     ' Id is watched as well because the node's text is the mesh's Id.
-    If e.PropertyName = NameOf(AegisMesh.GroupName) Or e.PropertyName = NameOf(AegisMesh.Constitutive) Or e.PropertyName = NameOf(AegisMesh.Id) Then
+    If e.PropertyName = NameOf(AegisMesh.GroupName) Or e.PropertyName = NameOf(AegisMesh.Type) Or e.PropertyName = NameOf(AegisMesh.Id) Then
       Update()
     End If
   End Sub
@@ -151,11 +151,11 @@ Public Class MeshNode
       If _mesh IsNot Nothing Then
         Select Case _mesh.Type
           Case AegisMesh.MeshType.Contact
-            Return ProjectTree.NodeClass.MeshProjectTreeNode.MeshTypeValues.Contact
+            Return ProjectTree.NodeClass.MeshProjectTreeNode.MeshTypeValues.OreContacts
           Case AegisMesh.MeshType.StopeOutline
-            Return ProjectTree.NodeClass.MeshProjectTreeNode.MeshTypeValues.StopeOutline
+            Return ProjectTree.NodeClass.MeshProjectTreeNode.MeshTypeValues.StopeOutlines
           Case AegisMesh.MeshType.Void
-            Return ProjectTree.NodeClass.MeshProjectTreeNode.MeshTypeValues.Void
+            Return ProjectTree.NodeClass.MeshProjectTreeNode.MeshTypeValues.Voids
           Case AegisMesh.MeshType.Unspecified
             Return ProjectTree.NodeClass.MeshProjectTreeNode.MeshTypeValues.Unspecified
         End Select
@@ -167,13 +167,13 @@ Public Class MeshNode
       ' Any value not matched below leaves the type as Unspecified.
       Dim t_mesh As AegisMesh.MeshType = AegisMesh.MeshType.Unspecified
       Select Case value
-        Case ProjectTree.NodeClass.MeshProjectTreeNode.MeshTypeValues.StopeOutline
+        Case ProjectTree.NodeClass.MeshProjectTreeNode.MeshTypeValues.StopeOutlines
           t_mesh = AegisMesh.MeshType.StopeOutline
-        Case ProjectTree.NodeClass.MeshProjectTreeNode.MeshTypeValues.Void
+        Case ProjectTree.NodeClass.MeshProjectTreeNode.MeshTypeValues.Voids
           t_mesh = AegisMesh.MeshType.Void
         Case ProjectTree.NodeClass.MeshProjectTreeNode.MeshTypeValues.Unspecified
           t_mesh = AegisMesh.MeshType.Unspecified
-        Case ProjectTree.NodeClass.MeshProjectTreeNode.MeshTypeValues.Contact
+        Case ProjectTree.NodeClass.MeshProjectTreeNode.MeshTypeValues.OreContacts
           t_mesh = AegisMesh.MeshType.Contact
       End Select
 
@@ -186,7 +186,7 @@ Public Class MeshNode
 
   Public Overrides ReadOnly Property Status As ProjectTree.NodeClass.AbstractProjectTreeNode.StatusTypes
     Get
-      Return StatusTypes.Enable
+      Return StatusTypes.NoStatus
     End Get
   End Property
 
@@ -200,11 +200,11 @@ Public Class MeshNode
       ' Export and Properties are enabled even in read-only mode.
       actionList.Add(New ProjectTree.NodeClass.ISupportsActions.Action(EXPORT_COMMAND, EXPORT_COMMAND, False, Nothing, True, True))
 
-      actionList.Add(New ProjectTree.NodeClass.ISupportsActions.Action(OFFSET_COMMAND, OFFSET_COMMAND, False, AppResources.GetMenuImage("Offset.png", AllowEdit), AllowEdit, True))
+      actionList.Add(New ProjectTree.NodeClass.ISupportsActions.Action(OFFSET_COMMAND, OFFSET_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, AllowEdit), AllowEdit, True))
 
-      actionList.Add(New ProjectTree.NodeClass.ISupportsActions.Action(GROUP_MESHES_COMMAND, GROUP_MESHES_COMMAND, False, AppResources.GetMenuImage("ungroup.png", AllowEdit), AllowEdit, True) With {.GroupName = "Actions"})
+      actionList.Add(New ProjectTree.NodeClass.ISupportsActions.Action(GROUP_MESHES_COMMAND, GROUP_MESHES_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, AllowEdit), AllowEdit, True) With {.GroupName = "Actions"})
       ' Remove from group is enabled only when the mesh is grouped and editing is allowed.
-      actionList.Add(New ProjectTree.NodeClass.ISupportsActions.Action(REMOVE_GROUP_COMMAND, REMOVE_GROUP_COMMAND, False, AppResources.GetMenuImage("ungroup.png", AllowEdit), (isGrouped AndAlso AllowEdit), True) With {.GroupName = "Actions"})
+      actionList.Add(New ProjectTree.NodeClass.ISupportsActions.Action(REMOVE_GROUP_COMMAND, REMOVE_GROUP_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, AllowEdit), (isGrouped AndAlso AllowEdit), True) With {.GroupName = "Actions"})
 
       actionList.Add(New ProjectTree.NodeClass.ISupportsActions.Action(MESH_PROPERTIES_COMMAND, MESH_PROPERTIES_COMMAND, False, My.Resources.info_16x16, True, True) With {.GroupName = "Properties"})
       Return actionList

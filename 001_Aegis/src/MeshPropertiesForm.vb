@@ -28,6 +28,19 @@ Public Class MeshPropertiesForm
     Private _bDisplayBaseUnits As Boolean
 
     ''' <summary>
+    ''' The meshes listed under the given title, in the project's units (metric shows base units).
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, meshes As IEnumerable(Of AegisMesh), title As String)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _lstMeshes = New BindingList(Of AegisMesh)(If(meshes Is Nothing, New List(Of AegisMesh), meshes.ToList()))
+        _bDisplayBaseUnits = globalSettings IsNot Nothing AndAlso globalSettings.ActiveProject IsNot Nothing AndAlso globalSettings.ActiveProject.Metric
+        Me.Text = title
+        AddHandler Me.Shown, AddressOf Form_Shown
+        AddHandler Me.HelpButtonClicked, AddressOf MeshPropertiesForm_HelpButtonClicked
+    End Sub
+
+    ''' <summary>
     ''' Builds the grid columns and binds the mesh list. Columns are appended without clearing, so
     ''' each further call adds another full set of columns.
     ''' </summary>

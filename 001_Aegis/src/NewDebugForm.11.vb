@@ -18,7 +18,7 @@ Partial Class NewDebugForm
     Private Sub BlastHealthCheckButton_Click(sender As Object, e As EventArgs)
         ' The CType cast throws InvalidCastException unless the sender is a DotNetBar.ButtonItem,
         ' so these handlers only work when wired to a ButtonItem.
-        SetDebugCheckSelectionFontColor(CType(sender, DotNetBar.ButtonItem))
+        qtz(CType(sender, DotNetBar.ButtonItem))
 
         ' Clearing the panel and then re-adding the shared control stops a second copy from being
         ' docked alongside it.
@@ -53,7 +53,7 @@ Partial Class NewDebugForm
     End Sub
 
     Private Sub SlotPatternHealthCheckButton_Click(sender As Object, e As EventArgs)
-        SetDebugCheckSelectionFontColor(CType(sender, DotNetBar.ButtonItem))
+        qtz(CType(sender, DotNetBar.ButtonItem))
 
         panel_preview.Controls.Clear()
 
@@ -103,7 +103,7 @@ Partial Class NewDebugForm
     End Sub
 
     Private Sub ProjectHealthCheckButton_Click(sender As Object, e As EventArgs)
-        SetDebugCheckSelectionFontColor(CType(sender, DotNetBar.ButtonItem))
+        qtz(CType(sender, DotNetBar.ButtonItem))
         panel_preview.Controls.Clear()
 
         If _basicDebugOutputControl Is Nothing Then
@@ -132,7 +132,7 @@ Partial Class NewDebugForm
     ''' CheckForEmptyObjectsAndCollections instead of CheckForNullDatabaseProducts.
     ''' </summary>
     Private Sub ProjectHealthCheckButton_Click_1(sender As Object, e As EventArgs)
-        SetDebugCheckSelectionFontColor(CType(sender, DotNetBar.ButtonItem))
+        qtz(CType(sender, DotNetBar.ButtonItem))
         panel_preview.Controls.Clear()
 
         If _basicDebugOutputControl Is Nothing Then
@@ -157,7 +157,7 @@ Partial Class NewDebugForm
     End Sub
 
     Private Sub PCFHealthCheckButton_Click(sender As Object, e As EventArgs)
-        SetDebugCheckSelectionFontColor(CType(sender, DotNetBar.ButtonItem))
+        qtz(CType(sender, DotNetBar.ButtonItem))
 
         panel_preview.Controls.Clear()
 
@@ -187,7 +187,7 @@ Partial Class NewDebugForm
     End Sub
 
     Private Sub CheckForInvalidBlastIDS_Click(sender As Object, e As EventArgs)
-        SetDebugCheckSelectionFontColor(CType(sender, DotNetBar.ButtonItem))
+        qtz(CType(sender, DotNetBar.ButtonItem))
 
         Dim msg As String = Nothing
 
@@ -219,9 +219,9 @@ Partial Class NewDebugForm
         Dim items As New List(Of DotNetBar.ButtonItem)
 
         ' Both buttons are placed under the same "Hanaro pattern restore" group label.
-        AddButtonToRoot("Hanaro pattern restore", CreateButtonForDebugForm("Hanaro Backup Restore", AddressOf RestoreHanaroBackupExperimental_Click, False))
+        qug("Hanaro pattern restore", quc("Hanaro Backup Restore", AddressOf RestoreHanaroBackupExperimental_Click, False))
 
-        AddButtonToRoot("Hanaro pattern restore", CreateButtonForDebugForm("Restore Delay Data", AddressOf BackupHanaroState, False))
+        qug("Hanaro pattern restore", quc("Restore Delay Data", AddressOf BackupHanaroState, False))
 
         Return items
 
@@ -230,7 +230,7 @@ Partial Class NewDebugForm
     Private Sub RestoreHanaroBackupExperimental_Click(sender As Object, e As EventArgs)
         Dim backupFolder As String
 
-        SetDebugCheckSelectionFontColor(CType(sender, DotNetBar.ButtonItem))
+        qtz(CType(sender, DotNetBar.ButtonItem))
 
         panel_preview.Controls.Clear()
 
@@ -279,7 +279,7 @@ Partial Class NewDebugForm
 
     Private Sub BackupHanaroState(sender As Object, e As EventArgs)
 
-        SetDebugCheckSelectionFontColor(CType(sender, DotNetBar.ButtonItem))
+        qtz(CType(sender, DotNetBar.ButtonItem))
 
         panel_preview.Controls.Clear()
 
@@ -335,9 +335,9 @@ Partial Class NewDebugForm
 
     Private Sub RestoreBackupDebugButtons()
         ' All three buttons go under the "Settings Backup" group label.
-        AddButtonToRoot("Settings Backup", CreateButtonForDebugForm("Settings Backup Action 1", AddressOf SettingsBackupAction1_Click, False))
-        AddButtonToRoot("Settings Backup", CreateButtonForDebugForm("Settings Backup Action 2", AddressOf SettingsBackupAction2_Click, False))
-        AddButtonToRoot("Settings Backup", CreateButtonForDebugForm("Settings Backup Action 3", AddressOf SettingsBackupAction3_Click, False))
+        qug("Settings Backup", quc("Settings Backup Action 1", AddressOf SettingsBackupAction1_Click, False))
+        qug("Settings Backup", quc("Settings Backup Action 2", AddressOf SettingsBackupAction2_Click, False))
+        qug("Settings Backup", quc("Settings Backup Action 3", AddressOf SettingsBackupAction3_Click, False))
     End Sub
 
     ''' <summary>
@@ -350,62 +350,62 @@ Partial Class NewDebugForm
 
         Dim items As New List(Of DotNetBar.ButtonItem)
 
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 1", AddressOf DebugAction01_Click, False))
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 2", AddressOf DebugAction02_Click, False))
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 3", AddressOf DebugAction03_Click, False))
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 4", AddressOf DebugAction04_Click, False))
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 5", AddressOf DebugAction05_Click, True))
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 6", AddressOf DebugAction06_Click, True))
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 7", AddressOf DebugAction07_Click, False))
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 8", AddressOf DebugAction08_Click, True))
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 9", AddressOf DebugAction09_Click, True))
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 10", AddressOf DebugAction10_Click, True))
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 11", AddressOf DebugAction11_Click, False))
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 12", AddressOf DebugAction12_Click, True))
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 13", AddressOf DebugAction13_Click, True))
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 14", AddressOf DebugAction14_Click, True))
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 15", AddressOf DebugAction15_Click, True))
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 16", AddressOf DebugAction16_Click, True))
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 17", AddressOf DebugAction17_Click, True))
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 18", AddressOf DebugAction18_Click, True))
+        qug(debugLabel, quc("Debug Action 1", AddressOf DebugAction01_Click, False))
+        qug(debugLabel, quc("Debug Action 2", AddressOf DebugAction02_Click, False))
+        qug(debugLabel, quc("Debug Action 3", AddressOf DebugAction03_Click, False))
+        qug(debugLabel, quc("Debug Action 4", AddressOf DebugAction04_Click, False))
+        qug(debugLabel, quc("Debug Action 5", AddressOf DebugAction05_Click, True))
+        qug(debugLabel, quc("Debug Action 6", AddressOf DebugAction06_Click, True))
+        qug(debugLabel, quc("Debug Action 7", AddressOf DebugAction07_Click, False))
+        qug(debugLabel, quc("Debug Action 8", AddressOf DebugAction08_Click, True))
+        qug(debugLabel, quc("Debug Action 9", AddressOf DebugAction09_Click, True))
+        qug(debugLabel, quc("Debug Action 10", AddressOf DebugAction10_Click, True))
+        qug(debugLabel, quc("Debug Action 11", AddressOf DebugAction11_Click, False))
+        qug(debugLabel, quc("Debug Action 12", AddressOf DebugAction12_Click, True))
+        qug(debugLabel, quc("Debug Action 13", AddressOf DebugAction13_Click, True))
+        qug(debugLabel, quc("Debug Action 14", AddressOf DebugAction14_Click, True))
+        qug(debugLabel, quc("Debug Action 15", AddressOf DebugAction15_Click, True))
+        qug(debugLabel, quc("Debug Action 16", AddressOf DebugAction16_Click, True))
+        qug(debugLabel, quc("Debug Action 17", AddressOf DebugAction17_Click, True))
+        qug(debugLabel, quc("Debug Action 18", AddressOf DebugAction18_Click, True))
 
         ' Each group gets its sub-buttons before the group itself is added to the root.
-        Dim group1 As DotNetBar.ButtonItem = CreateGroupButtonForDebugForm("Debug Group 1")
-        AddSubButtonForDebugForm(group1, "Debug Action 19", AddressOf DebugAction19_Click, True)
-        AddButtonToRoot(debugLabel, group1)
+        Dim group1 As DotNetBar.ButtonItem = qud("Debug Group 1")
+        que(group1, "Debug Action 19", AddressOf DebugAction19_Click, True)
+        qug(debugLabel, group1)
 
-        Dim group2 As DotNetBar.ButtonItem = CreateGroupButtonForDebugForm("Debug Group 2")
-        AddSubButtonForDebugForm(group2, "Debug Action 20", AddressOf DebugAction20_Click, True)
-        AddSubButtonForDebugForm(group2, "Debug Action 21", AddressOf DebugAction21_Click, True)
-        AddButtonToRoot(debugLabel, group2)
+        Dim group2 As DotNetBar.ButtonItem = qud("Debug Group 2")
+        que(group2, "Debug Action 20", AddressOf DebugAction20_Click, True)
+        que(group2, "Debug Action 21", AddressOf DebugAction21_Click, True)
+        qug(debugLabel, group2)
 
-        Dim group3 As DotNetBar.ButtonItem = CreateGroupButtonForDebugForm("Debug Group 3")
-        AddSubButtonForDebugForm(group3, "Debug Action 22", AddressOf DebugAction22_Click, True)
-        AddSubButtonForDebugForm(group3, "Debug Action 23", AddressOf DebugAction23_Click, True)
-        AddButtonToRoot(debugLabel, group3)
+        Dim group3 As DotNetBar.ButtonItem = qud("Debug Group 3")
+        que(group3, "Debug Action 22", AddressOf DebugAction22_Click, True)
+        que(group3, "Debug Action 23", AddressOf DebugAction23_Click, True)
+        qug(debugLabel, group3)
 
-        Dim group4 As DotNetBar.ButtonItem = CreateGroupButtonForDebugForm("Debug Group 4")
-        AddSubButtonForDebugForm(group4, "Debug Action 24", AddressOf DebugAction24_Click, True)
-        AddButtonToRoot(debugLabel, group4)
+        Dim group4 As DotNetBar.ButtonItem = qud("Debug Group 4")
+        que(group4, "Debug Action 24", AddressOf DebugAction24_Click, True)
+        qug(debugLabel, group4)
 
-        Dim group5 As DotNetBar.ButtonItem = CreateGroupButtonForDebugForm("Debug Group 5")
-        AddSubButtonForDebugForm(group5, "Debug Action 25", AddressOf DebugAction25_Click, False)
-        AddSubButtonForDebugForm(group5, "Debug Action 26", AddressOf DebugAction26_Click, True)
-        AddSubButtonForDebugForm(group5, "Debug Action 27", AddressOf DebugAction27_Click, True)
-        AddButtonToRoot(debugLabel, group5)
+        Dim group5 As DotNetBar.ButtonItem = qud("Debug Group 5")
+        que(group5, "Debug Action 25", AddressOf DebugAction25_Click, False)
+        que(group5, "Debug Action 26", AddressOf DebugAction26_Click, True)
+        que(group5, "Debug Action 27", AddressOf DebugAction27_Click, True)
+        qug(debugLabel, group5)
 
-        Dim group6 As DotNetBar.ButtonItem = CreateGroupButtonForDebugForm("Debug Group 6")
+        Dim group6 As DotNetBar.ButtonItem = qud("Debug Group 6")
         ' All three options share DebugGroupOption_Click. The handler can only tell them apart
         ' through the sender, so each option needs its own distinct text.
-        AddSubButtonForDebugForm(group6, "Debug Option A", AddressOf DebugGroupOption_Click, True)
-        AddSubButtonForDebugForm(group6, "Debug Option B", AddressOf DebugGroupOption_Click, True)
-        AddSubButtonForDebugForm(group6, "Debug Option C", AddressOf DebugGroupOption_Click, True)
-        AddButtonToRoot(debugLabel, group6)
+        que(group6, "Debug Option A", AddressOf DebugGroupOption_Click, True)
+        que(group6, "Debug Option B", AddressOf DebugGroupOption_Click, True)
+        que(group6, "Debug Option C", AddressOf DebugGroupOption_Click, True)
+        qug(debugLabel, group6)
 
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 28", AddressOf DebugAction28_Click, False))
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 29", AddressOf DebugAction29_Click, False))
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 30", AddressOf DebugAction30_Click, False))
-        AddButtonToRoot(debugLabel, CreateButtonForDebugForm("Debug Action 31", AddressOf DebugAction31_Click, False))
+        qug(debugLabel, quc("Debug Action 28", AddressOf DebugAction28_Click, False))
+        qug(debugLabel, quc("Debug Action 29", AddressOf DebugAction29_Click, False))
+        qug(debugLabel, quc("Debug Action 30", AddressOf DebugAction30_Click, False))
+        qug(debugLabel, quc("Debug Action 31", AddressOf DebugAction31_Click, False))
 
         Return items
 

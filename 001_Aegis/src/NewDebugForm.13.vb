@@ -120,7 +120,7 @@ Partial Public Class NewDebugForm
             sw.write()
         ElseIf (fa.EndsWith(ProjectConstants.Mesh_DXFFileExtension)) Then
 
-            Dim ls As List(Of Polyline) = New List(Of Polyline)
+            Dim ls As List(Of UU_IO.DXF.Geometry.Polyline) = New List(Of UU_IO.DXF.Geometry.Polyline)
 
             ' Index i pairs each line with its ring entity because ring_lines was built from the
             ' same RingEntities collection in the same order, so both lists stay the same length.
@@ -130,7 +130,7 @@ Partial Public Class NewDebugForm
                 For Each p In pp.points
                     list_p3d.Add(New Point3D(p.x, p.y, p.z, ""))
                 Next
-                Dim pl As Polyline = New Polyline(re.Id, list_p3d, False)
+                Dim pl As UU_IO.DXF.Geometry.Polyline = New UU_IO.DXF.Geometry.Polyline(re.Id, list_p3d, False)
                 ls.Add(pl)
             Next
             ' No converter is passed for metric projects; imperial projects get the same

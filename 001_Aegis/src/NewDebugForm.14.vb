@@ -32,7 +32,7 @@ Partial Public Class NewDebugForm
 
         ' The handlers cast sender to ButtonItem, so they must only be wired to DotNetBar button
         ' items; any other sender throws an InvalidCastException.
-        SetActiveButton(CType(sender, DevComponents.DotNetBar.ButtonItem))
+        qtz(CType(sender, DevComponents.DotNetBar.ButtonItem))
         panel_preview.Controls.Clear()
 
         control = New BasicDebugOutputControl()
@@ -76,27 +76,27 @@ Partial Public Class NewDebugForm
     ''' Opens the form to copy ring planes (described further in the UI).
     ''' </summary>
     Private Sub buttonCopyRingPlanes_Click(sender As Object, e As EventArgs)
-        SetActiveButton(CType(sender, DevComponents.DotNetBar.ButtonItem))
+        qtz(CType(sender, DevComponents.DotNetBar.ButtonItem))
         panel_preview.Controls.Clear()
         Dim copyRingPlanesForm = New CopyRingPlanes(_global, True)
-        EmbedForm(copyRingPlanesForm)
+        qty(copyRingPlanesForm)
     End Sub
 
     ''' <summary>
     ''' Opens the form to copy lines over a range of rings.
     ''' </summary>
     Private Sub TestLines_Click(sender As Object, e As EventArgs)
-        SetActiveButton(CType(sender, DevComponents.DotNetBar.ButtonItem))
+        qtz(CType(sender, DevComponents.DotNetBar.ButtonItem))
         panel_preview.Controls.Clear()
         Dim buildLinesForm = New BuildLines(_global)
-        EmbedForm(buildLinesForm)
+        qty(buildLinesForm)
     End Sub
 
     ''' <summary>
     ''' DUIType test sequence file save
     ''' </summary>
     Private Sub buttonSaveTestSlotPattern_Click(sender As Object, e As EventArgs)
-        SetActiveButton(CType(sender, DevComponents.DotNetBar.ButtonItem))
+        qtz(CType(sender, DevComponents.DotNetBar.ButtonItem))
         panel_preview.Controls.Clear()
 
         ' This assumes the active project, scenario, ring set and selected ring all exist, because
@@ -113,7 +113,7 @@ Partial Public Class NewDebugForm
     Private Sub ButtonExpressionTest_Click(sender As Object, e As EventArgs)
         Dim exp As ExpansionExpressionBuilder
 
-        SetActiveButton(CType(sender, DevComponents.DotNetBar.ButtonItem))
+        qtz(CType(sender, DevComponents.DotNetBar.ButtonItem))
         panel_preview.Controls.Clear()
 
         ' ActiveProject itself is not checked here. Only the scenario, ring set and first ring
@@ -126,7 +126,7 @@ Partial Public Class NewDebugForm
             exp = New ExpansionExpressionBuilder(_global, _global.ActiveProject.ActiveScenario.ActiveRingSet.RingEntities(0))
         End If
 
-        EmbedForm(exp)
+        qty(exp)
     End Sub
 
 #End Region
@@ -190,7 +190,7 @@ Partial Public Class NewDebugForm
         Dim candidateRingSets As List(Of RingSet)
         Dim dist As Double
 
-        SetActiveButton(CType(sender, DevComponents.DotNetBar.ButtonItem))
+        qtz(CType(sender, DevComponents.DotNetBar.ButtonItem))
         panel_preview.Controls.Clear()
         debugOutput = New BasicDebugOutputControl()
         panel_preview.Controls.Add(debugOutput)
@@ -330,15 +330,15 @@ Partial Public Class NewDebugForm
     ''' Open DUI test suite for pre-alpha testing.
     ''' </summary>
     Private Sub buttonOpenDUITestDialog_Click(sender As Object, e As EventArgs)
-        SetActiveButton(CType(sender, DevComponents.DotNetBar.ButtonItem))
+        qtz(CType(sender, DevComponents.DotNetBar.ButtonItem))
         panel_preview.Controls.Clear()
-        EmbedForm(New DUITestingForm())
+        qty(New DUITestingForm())
     End Sub
 
     Private Sub buttonOutputToConsole_Click(sender As Object, e As EventArgs)
         Dim debugOutput As BasicDebugOutputControl
 
-        SetActiveButton(CType(sender, DevComponents.DotNetBar.ButtonItem))
+        qtz(CType(sender, DevComponents.DotNetBar.ButtonItem))
         panel_preview.Controls.Clear()
 
         debugOutput = New BasicDebugOutputControl()
@@ -349,11 +349,11 @@ Partial Public Class NewDebugForm
     ''' Adds the licensing test buttons.
     ''' </summary>
     Private Sub AddLicensingTestButtons()
-        AddButtonToGroup("Licensing", CreateButton("Create licensing system access", New ButtonActionHandler(AddressOf buttonCreateLicensingSystemAccess_Click), True))
-        AddButtonToGroup("Licensing", CreateButton("Test designer license", New ButtonActionHandler(AddressOf buttonLicenseTestDesignerLicense_Click), True))
-        AddButtonToGroup("Licensing", CreateButton("Test analyzer license", New ButtonActionHandler(AddressOf buttonLicenseTestAnalyzerLicense_Click), True))
-        AddButtonToGroup("Licensing", CreateButton("Show license details", New ButtonActionHandler(AddressOf buttonLicenseTestLicenseDetails_Click), True))
-        AddButtonToGroup("Licensing", CreateButton("Test licensing system access", New ButtonActionHandler(AddressOf buttonTestLicensingSystemAccess_Click), True))
+        qug("Licensing", quc("Create licensing system access", New ButtonActionHandler(AddressOf buttonCreateLicensingSystemAccess_Click), True))
+        qug("Licensing", quc("Test designer license", New ButtonActionHandler(AddressOf buttonLicenseTestDesignerLicense_Click), True))
+        qug("Licensing", quc("Test analyzer license", New ButtonActionHandler(AddressOf buttonLicenseTestAnalyzerLicense_Click), True))
+        qug("Licensing", quc("Show license details", New ButtonActionHandler(AddressOf buttonLicenseTestLicenseDetails_Click), True))
+        qug("Licensing", quc("Test licensing system access", New ButtonActionHandler(AddressOf buttonTestLicensingSystemAccess_Click), True))
     End Sub
 
     ''' <summary>

@@ -24,12 +24,12 @@ Partial Public Class NewDebugForm
 
     Private Sub qtx(sender As Object, e As EventArgs)
         If qnk Is Nothing Then
-            qts("")
+            output("")
             Return
         End If
 
         If Not qnk.IsSystemValid() Then
-            qts("Invalid Flexlm")
+            output("Invalid Flexlm")
             Return
         End If
 
@@ -48,7 +48,7 @@ Partial Public Class NewDebugForm
         qnm.WorkerReportsProgress = True
         AddHandler qnm.ProgressChanged, AddressOf quv
         AddHandler qnm.RunWorkerCompleted, AddressOf quw
-        qts("Checker initialization")
+        output("Checker initialization")
         ' 5000 is passed to the worker as its start argument.
         qnm.RunWorkerAsync(5000)
     End Sub
@@ -253,7 +253,7 @@ Partial Public Class NewDebugForm
             Me,
             text,
             caption,
-            MessageType.Information,
+            MessageType.Info,
             Nothing, Nothing, Nothing, Nothing, False,
             FormStartPosition.CenterParent
         )

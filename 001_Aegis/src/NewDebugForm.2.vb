@@ -45,74 +45,74 @@ Partial Public Class NewDebugForm
     End Sub
 
     Private Sub addGeneralDebugButtons()
-        addButtonItem("", createButtonItem("", AddressOf deactivateCSharpControlDebug, True))
-        addButtonItem("", createButtonItem("", AddressOf showBoundariesDebug, True))
-        addButtonItem("", createButtonItem("", AddressOf marchingCubesDebug, True))
-        addButtonItem("", createButtonItem("", AddressOf createOreDebug, True))
-        addButtonItem("", createButtonItem("", AddressOf closeBoundariesDebug, True))
-        addButtonItem("", createButtonItem("", AddressOf createBlockModelEntityDebug, True))
-        addButtonItem("", createButtonItem("", AddressOf DisplayMeshNormals, True))
-        addButtonItem("", createButtonItem("", AddressOf DemoIsoSurface, True))
+        qug("", quc("", AddressOf deactivateCSharpControlDebug, True))
+        qug("", quc("", AddressOf showBoundariesDebug, True))
+        qug("", quc("", AddressOf marchingCubesDebug, True))
+        qug("", quc("", AddressOf createOreDebug, True))
+        qug("", quc("", AddressOf closeBoundariesDebug, True))
+        qug("", quc("", AddressOf createBlockModelEntityDebug, True))
+        qug("", quc("", AddressOf DisplayMeshNormals, True))
+        qug("", quc("", AddressOf DemoIsoSurface, True))
         '
         ' first sub menu
         '
-        Dim firstSubMenu As ButtonItem = createSubMenuItem("")
-        addButtonItem(firstSubMenu, "", AddressOf aegisMeshIconDebug, True)
-        addButtonItem(firstSubMenu, "", AddressOf createRCCBlockDebug, True)
-        addButtonItem(firstSubMenu, "", AddressOf wanderVoidDebug, True)
-        addButtonItem(firstSubMenu, "", AddressOf plotIntersectionSetPathVoronoiDebug, True)
-        addButtonItem(firstSubMenu, "", AddressOf plotIntersectionSetPathNoBetaVoronoiDebug, True)
-        addButtonItem("", firstSubMenu)
-        addButtonItem("", createButtonItem("", AddressOf buildBetaMinusMaterialDebug2, True))
-        addButtonItem("", createButtonItem("", AddressOf voronoiSphereDebug2, True))
-        addButtonItem("", createButtonItem("", AddressOf preserveNMinusOneConnectionsDebug2, True))
-        addButtonItem("", createButtonItem("", AddressOf gibsonsRulesDebug, True))
-        addButtonItem("", createButtonItem("", AddressOf bridgeMapDebug, True))
-        addButtonItem("", createButtonItem("", AddressOf newEqualitiesWindowsUIDebug, True))
-        addButtonItem("", createButtonItem("", AddressOf newGroupBoxesUIDebug, True))
-        addButtonItem("", createButtonItem("", AddressOf newComparisonBoxesUIDebug, False))
+        Dim firstSubMenu As ButtonItem = qud("")
+        que(firstSubMenu, "", AddressOf aegisMeshIconDebug, True)
+        que(firstSubMenu, "", AddressOf createRCCBlockDebug, True)
+        que(firstSubMenu, "", AddressOf wanderVoidDebug, True)
+        que(firstSubMenu, "", AddressOf plotIntersectionSetPathVoronoiDebug, True)
+        que(firstSubMenu, "", AddressOf plotIntersectionSetPathNoBetaVoronoiDebug, True)
+        qug("", firstSubMenu)
+        qug("", quc("", AddressOf buildBetaMinusMaterialDebug2, True))
+        qug("", quc("", AddressOf voronoiSphereDebug2, True))
+        qug("", quc("", AddressOf preserveNMinusOneConnectionsDebug2, True))
+        qug("", quc("", AddressOf gibsonsRulesDebug, True))
+        qug("", quc("", AddressOf bridgeMapDebug, True))
+        qug("", quc("", AddressOf newEqualitiesWindowsUIDebug, True))
+        qug("", quc("", AddressOf newGroupBoxesUIDebug, True))
+        qug("", quc("", AddressOf newComparisonBoxesUIDebug, False))
         '
         ' second sub menu
         '
-        Dim secondSubMenu As ButtonItem = createSubMenuItem("")
-        addButtonItem(secondSubMenu, "", AddressOf equalitiesWindowsUIDebug, True)
-        addButtonItem(secondSubMenu, "", AddressOf dynamicScriptWindowsFormDebug, True)
-        addButtonItem("", secondSubMenu)
-        addButtonItem("", createButtonItem("", AddressOf typeETaskAndEvaluationWindowsFormDebug, True))
+        Dim secondSubMenu As ButtonItem = qud("")
+        que(secondSubMenu, "", AddressOf equalitiesWindowsUIDebug, True)
+        que(secondSubMenu, "", AddressOf dynamicScriptWindowsFormDebug, True)
+        qug("", secondSubMenu)
+        qug("", quc("", AddressOf typeETaskAndEvaluationWindowsFormDebug, True))
         '
         ' third sub menu
         '
-        Dim thirdSubMenu As ButtonItem = createSubMenuItem("")
-        addButtonItem(thirdSubMenu, "", AddressOf sEvaluationWindowsFormDebug, True)
-        addButtonItem(thirdSubMenu, "", AddressOf betaMinusMaterialDebug, True)
-        addButtonItem(thirdSubMenu, "", AddressOf selectMeshDebug, True)
-        addButtonItem("", thirdSubMenu)
-        addButtonItem("", createButtonItem("", AddressOf getMaxCurvatureDebug, True))
+        Dim thirdSubMenu As ButtonItem = qud("")
+        que(thirdSubMenu, "", AddressOf sEvaluationWindowsFormDebug, True)
+        que(thirdSubMenu, "", AddressOf betaMinusMaterialDebug, True)
+        que(thirdSubMenu, "", AddressOf selectMeshDebug, True)
+        qug("", thirdSubMenu)
+        qug("", quc("", AddressOf getMaxCurvatureDebug, True))
         '
         ' surface sub menu
         '
-        Dim surfaceSubMenu As ButtonItem = createSubMenuItem("")
+        Dim surfaceSubMenu As ButtonItem = qud("")
         ' Both surface items share one handler. Their Checked state is read from the viewport so
         ' the menu starts in sync with it.
-        _backfaceGrayButtonItem = createButtonItem("", AddressOf toggleSurfaceDebug, True)
+        _backfaceGrayButtonItem = quc("", AddressOf toggleSurfaceDebug, True)
         _backfaceGrayButtonItem.Checked = _cadViewport.ShowBackfaceAsGray
-        _drawSurfaceButtonItem = createButtonItem("", AddressOf toggleSurfaceDebug, True)
+        _drawSurfaceButtonItem = quc("", AddressOf toggleSurfaceDebug, True)
         _drawSurfaceButtonItem.Checked = _cadViewport.DrawSurface
         surfaceSubMenu.SubItems.AddRange(New BaseItem() {_backfaceGrayButtonItem, _drawSurfaceButtonItem})
-        addButtonItem("", surfaceSubMenu)
+        qug("", surfaceSubMenu)
         '
         ' last sub menu
         '
-        Dim lastSubMenu As ButtonItem = createSubMenuItem("")
-        addButtonItem(lastSubMenu, "", AddressOf flipMeshesInViewDebug2, False)
-        addButtonItem(lastSubMenu, "", AddressOf cleanUpViewDebug, False)
-        addButtonItem("", lastSubMenu)
-        addButtonItem("", createButtonItem("", AddressOf toggleCLippingPlane, False))
+        Dim lastSubMenu As ButtonItem = qud("")
+        que(lastSubMenu, "", AddressOf flipMeshesInViewDebug2, False)
+        que(lastSubMenu, "", AddressOf cleanUpViewDebug, False)
+        qug("", lastSubMenu)
+        qug("", quc("", AddressOf toggleCLippingPlane, False))
     End Sub
 
     Private Sub deactivateCSharpControlDebug(sender As Object, e As EventArgs)
         Dim button As ButtonItem = DirectCast(sender, ButtonItem)
-        selectDebugButton(button)
+        qtz(button)
         panel_preview.Controls.Clear()
         SelectMeshState.getInstance().SelectionSet.Clear()
         SelectMeshState.getInstance().Message = ""
@@ -136,12 +136,12 @@ Partial Public Class NewDebugForm
         If selectionSet.Count = 1 AndAlso TypeOf selectionSet(0) Is AegisMesh Then
             Dim m As AegisMesh = selectionSet(0)
             Dim form As New TrianglesAndPointsForm(_global, m)
-            showInPreview(form)
+            qty(form)
         End If
     End Sub
 
     Private Sub showBoundariesDebug(sender As Object, e As EventArgs)
-        selectDebugButton(DirectCast(sender, ButtonItem))
+        qtz(DirectCast(sender, ButtonItem))
         panel_preview.Controls.Clear()
         SelectMeshState.getInstance().SelectionSet.Clear()
         SelectMeshState.getInstance().Message = ""
@@ -187,7 +187,7 @@ Partial Public Class NewDebugForm
     End Sub
 
     Private Sub marchingCubesDebug(sender As Object, e As EventArgs)
-        selectDebugButton(DirectCast(sender, ButtonItem))
+        qtz(DirectCast(sender, ButtonItem))
         panel_preview.Controls.Clear()
         Dim output As New BasicDebugOutputControl()
         panel_preview.Controls.Add(output)
@@ -269,14 +269,14 @@ Partial Public Class NewDebugForm
     End Sub
 
     Private Sub createOreDebug(sender As Object, e As EventArgs)
-        selectDebugButton(DirectCast(sender, ButtonItem))
+        qtz(DirectCast(sender, ButtonItem))
         panel_preview.Controls.Clear()
         Dim ore As New CreateOre(_global, _cadViewport)
-        showInPreview(ore)
+        qty(ore)
     End Sub
 
     Private Sub closeBoundariesDebug(sender As Object, e As EventArgs)
-        selectDebugButton(DirectCast(sender, ButtonItem))
+        qtz(DirectCast(sender, ButtonItem))
         panel_preview.Controls.Clear()
         SelectMeshState.getInstance().SelectionSet.Clear()
         SelectMeshState.getInstance().Message = ""
@@ -308,7 +308,7 @@ Partial Public Class NewDebugForm
     End Sub
 
     Private Sub createBlockModelEntityDebug(sender As Object, e As EventArgs)
-        selectDebugButton(DirectCast(sender, ButtonItem))
+        qtz(DirectCast(sender, ButtonItem))
         panel_preview.Controls.Clear()
         ' Replaces any existing block model entity on the active project.
         _global.ActiveProject.BlockModelEntity = New BlockModelEntity(_global.ActiveProject.BlockModel)

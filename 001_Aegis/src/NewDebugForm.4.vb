@@ -17,7 +17,7 @@ Partial Public Class NewDebugForm
 
 #Region "Methods"
     Private Sub btn_Preview_Click(sender As Object, e As EventArgs)
-        setToggleButton(DirectCast(sender, DevComponents.DotNetBar.ButtonItem))
+        qtz(DirectCast(sender, DevComponents.DotNetBar.ButtonItem))
 
         ' Remove the previous tool's output before showing the new one.
         panel_preview.Controls.Clear()
@@ -68,7 +68,7 @@ Partial Public Class NewDebugForm
     End Sub
 
     Private Sub btn_voxelize_Click(sender As Object, e As EventArgs)
-        setToggleButton(DirectCast(sender, DevComponents.DotNetBar.ButtonItem))
+        qtz(DirectCast(sender, DevComponents.DotNetBar.ButtonItem))
 
         panel_preview.Controls.Clear()
 
@@ -92,7 +92,7 @@ Partial Public Class NewDebugForm
         ' above. An empty selection set makes this index throw.
         Dim mesh = SelectMeshState.getInstance.SelectionSet(0)
         Dim voxelize = New VoxelizeMeshForm(_global, mesh)
-        _SetOutputCtrl(voxelize)
+        qty(voxelize)
 
         Me.Visible = True
     End Sub
@@ -100,16 +100,16 @@ Partial Public Class NewDebugForm
     Private Sub btn_pVoxelize_Click(sender As Object, e As EventArgs)
         Dim pVoxelize As PrototypeVoxelizeMeshForm
 
-        setToggleButton(DirectCast(sender, DevComponents.DotNetBar.ButtonItem))
+        qtz(DirectCast(sender, DevComponents.DotNetBar.ButtonItem))
 
         panel_preview.Controls.Clear()
 
         pVoxelize = New PrototypeVoxelizeMeshForm(_global, viewport)
-        _SetOutputCtrl(pVoxelize)
+        qty(pVoxelize)
     End Sub
 
     Private Sub btn_Select_Click(sender As Object, e As EventArgs)
-        setToggleButton(DirectCast(sender, DevComponents.DotNetBar.ButtonItem))
+        qtz(DirectCast(sender, DevComponents.DotNetBar.ButtonItem))
 
         panel_preview.Controls.Clear()
 
@@ -229,36 +229,36 @@ Partial Public Class NewDebugForm
     ''' </summary>
     Private Function selection_getBinaryReportSize(rpt As Report) As Long
         Using ms As New MemoryStream
-            rpt.Write(ms, calmeZo.Aegis.Base.Version.Current)
+            rpt.Write(ms, calmeZo.Aegis.Base.Versions.Releases.Current)
             Return ms.Length
         End Using
     End Function
 
     Private Function selection_getBinaryReportPageSize(page As ReportPage) As Long
         Using ms As New MemoryStream
-            page.WriteToStream(ms, calmeZo.Aegis.Base.Version.Current)
+            page.WriteToStream(ms, calmeZo.Aegis.Base.Versions.Releases.Current)
             Return ms.Length
         End Using
     End Function
 
     Private Function selection_getBinaryReportItemSize(item As IReportItem) As Long
         Using ms As New MemoryStream
-            item.writeToStream(ms, calmeZo.Aegis.Base.Version.Current)
+            item.writeToStream(ms, calmeZo.Aegis.Base.Versions.Releases.Current)
             Return ms.Length
         End Using
     End Function
 
     Private Sub btn_Delete_Click(sender As Object, e As EventArgs)
-        setToggleButton(DirectCast(sender, DevComponents.DotNetBar.ButtonItem))
+        qtz(DirectCast(sender, DevComponents.DotNetBar.ButtonItem))
         panel_preview.Controls.Clear()
 
         Dim _rpt = New ProjectReportsManager(_global)
-        _SetOutputCtrl(_rpt)
+        qty(_rpt)
     End Sub
 
 #Region "Tree"
     Private Sub btn_Tree_Click(sender As Object, e As EventArgs)
-        setToggleButton(DirectCast(sender, DevComponents.DotNetBar.ButtonItem))
+        qtz(DirectCast(sender, DevComponents.DotNetBar.ButtonItem))
         panel_preview.Controls.Clear()
 
         PopulateTreeView()

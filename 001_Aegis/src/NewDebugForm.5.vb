@@ -60,7 +60,7 @@ Partial Public Class NewDebugForm
                     ' Each report writes itself straight into the gzip stream. The restore step
                     ' builds reports one after another from the same stream, so each report must
                     ' read back exactly the bytes it wrote here.
-                    _report.Write(_gzip, calmeZo.Aegis.Base.Version.v1000)
+                    _report.Write(_gzip, calmeZo.Aegis.Base.Version.MostRecent)
                 Next
             End Using
             _report_all_bytes = _ms.ToArray()
@@ -136,48 +136,48 @@ Partial Public Class NewDebugForm
 
         Const _debug_mainPanel As String = "Debug"
 
-        AddToPanel(_debug_mainPanel, NewButtonItem("Translate D1", AddressOf TranslateMasterD1Forms, False))
+        qug(_debug_mainPanel, quc("Translate D1", AddressOf TranslateMasterD1Forms, False))
 
 
-        Dim _button_master_articulation = AddSubPanel("Master articulation")
-        AddButtonItem(_button_master_articulation, "Master articulation", AddressOf HandleMasterArticulationEditing, True)
-        AddButtonItem(_button_master_articulation, "Draw", AddressOf DrawMasterArticulations, True)
-        AddButtonItem(_button_master_articulation, "Random gradation", AddressOf HandleMasterArticulationRandomGradationEditing, True)
-        AddToPanel(_debug_mainPanel, _button_master_articulation)
+        Dim _button_master_articulation = qud("Master articulation")
+        que(_button_master_articulation, "Master articulation", AddressOf HandleMasterArticulationEditing, True)
+        que(_button_master_articulation, "Draw", AddressOf DrawMasterArticulations, True)
+        que(_button_master_articulation, "Random gradation", AddressOf HandleMasterArticulationRandomGradationEditing, True)
+        qug(_debug_mainPanel, _button_master_articulation)
 
 
-        AddToPanel(_debug_mainPanel, NewButtonItem("Connect to TDB", AddressOf ConnectFromTDB, False))
-        AddToPanel(_debug_mainPanel, NewButtonItem("Save To TDB", AddressOf SaveToTDB, False))
-        AddToPanel(_debug_mainPanel, NewButtonItem("", AddressOf HandleDebugAction1, False))
+        qug(_debug_mainPanel, quc("Connect to TDB", AddressOf ConnectFromTDB, False))
+        qug(_debug_mainPanel, quc("Save To TDB", AddressOf SaveToTDB, False))
+        qug(_debug_mainPanel, quc("", AddressOf HandleDebugAction1, False))
 
-        Dim _first_tools_panel = AddSubPanel("")
-        AddButtonItem(_first_tools_panel, "", AddressOf HandleDebugAction2, True)
-        AddButtonItem(_first_tools_panel, "", AddressOf HandleDebugAction3, True)
-        AddToPanel(_debug_mainPanel, _first_tools_panel)
+        Dim _first_tools_panel = qud("")
+        que(_first_tools_panel, "", AddressOf HandleDebugAction2, True)
+        que(_first_tools_panel, "", AddressOf HandleDebugAction3, True)
+        qug(_debug_mainPanel, _first_tools_panel)
 
-        Dim _second_tools_panel = AddSubPanel("")
-        AddButtonItem(_second_tools_panel, "", AddressOf HandleDebugAction4, False)
-        AddButtonItem(_second_tools_panel, "", AddressOf HandleDebugAction5, True)
-        AddButtonItem(_second_tools_panel, "", AddressOf HandleDebugAction6, False)
-        AddButtonItem(_second_tools_panel, "", AddressOf HandleDebugAction7, False)
-        AddButtonItem(_second_tools_panel, "", AddressOf HandleDebugAction8, False)
-        AddButtonItem(_second_tools_panel, "", AddressOf HandleDebugAction9, False)
-        AddButtonItem(_second_tools_panel, "", AddressOf HandleDebugAction10, True)
-        AddButtonItem(_second_tools_panel, "", AddressOf HandleDebugAction11, True)
-        AddToPanel(_debug_mainPanel, _second_tools_panel)
+        Dim _second_tools_panel = qud("")
+        que(_second_tools_panel, "", AddressOf HandleDebugAction4, False)
+        que(_second_tools_panel, "", AddressOf HandleDebugAction5, True)
+        que(_second_tools_panel, "", AddressOf HandleDebugAction6, False)
+        que(_second_tools_panel, "", AddressOf HandleDebugAction7, False)
+        que(_second_tools_panel, "", AddressOf HandleDebugAction8, False)
+        que(_second_tools_panel, "", AddressOf HandleDebugAction9, False)
+        que(_second_tools_panel, "", AddressOf HandleDebugAction10, True)
+        que(_second_tools_panel, "", AddressOf HandleDebugAction11, True)
+        qug(_debug_mainPanel, _second_tools_panel)
 
-        Dim _export_panel = AddSubPanel("")
-        AddButtonItem(_export_panel, "")
-        AddButtonItem(_export_panel, "", AddressOf ExportArticulation, False)
-        AddButtonItem(_export_panel, "", AddressOf ExportHoles, False)
-        AddButtonItem(_export_panel, "", AddressOf ExportStation, False)
-        AddButtonItem(_export_panel, "")
-        AddButtonItem(_export_panel, "", AddressOf ExportArticulationRandomGradation, False)
-        AddButtonItem(_export_panel, "", AddressOf ExportHolesRandomGradation, False)
-        AddToPanel(_debug_mainPanel, _export_panel)
+        Dim _export_panel = qud("")
+        que(_export_panel, "")
+        que(_export_panel, "", AddressOf ExportArticulation, False)
+        que(_export_panel, "", AddressOf ExportHoles, False)
+        que(_export_panel, "", AddressOf ExportStation, False)
+        que(_export_panel, "")
+        que(_export_panel, "", AddressOf ExportArticulationRandomGradation, False)
+        que(_export_panel, "", AddressOf ExportHolesRandomGradation, False)
+        qug(_debug_mainPanel, _export_panel)
 
-        AddToPanel(_debug_mainPanel, NewButtonItem("", AddressOf HandleDebugAction12, False))
-        AddToPanel(_debug_mainPanel, NewButtonItem("", AddressOf HandleDebugAction13, False))
+        qug(_debug_mainPanel, quc("", AddressOf HandleDebugAction12, False))
+        qug(_debug_mainPanel, quc("", AddressOf HandleDebugAction13, False))
 
         Return (_buttonItems)
     End Function

@@ -18,7 +18,7 @@ Partial Public Class NewDebugForm
         ' End Select, the way a Return would.
         Select Case 0
             Case 0
-                FlashButtonItem(CType(sender, ButtonItem))
+                qtz(CType(sender, ButtonItem))
 
                 ' Each button clears the preview panel first, so only one preview or output is
                 ' hosted at a time.
@@ -31,7 +31,7 @@ Partial Public Class NewDebugForm
 
         Select Case 0
             Case 0
-                FlashButtonItem(CType(sender, ButtonItem))
+                qtz(CType(sender, ButtonItem))
                 Me.panel_preview.Controls.Clear()
                 Dim dxfFileName As String = SelectDXFFile()
                 ' Only a Nothing result is treated as a cancelled dialog.
@@ -141,7 +141,7 @@ Partial Public Class NewDebugForm
 
         Select Case 0
             Case 0
-                FlashButtonItem(CType(sender, ButtonItem))
+                qtz(CType(sender, ButtonItem))
 
                 panel_preview.Controls.Clear()
                 ' The output control is added before the file is chosen, so a cancel or a missing

@@ -161,7 +161,7 @@ Partial Class NewDebugForm
 
             Next
 
-            Dim xNewHole As Hole = HoleFactory.NewHoleFromPolyline(xHole.Value.Name, xPoints, xHole.Value.Radius, False, String.Empty, False)
+            Dim xNewHole As Hole = UUBase.Common.Core.HoleFactory.NewHoleFromPolyline(xHole.Value.Name, xPoints, xHole.Value.Radius, False, String.Empty, False)
             xNewHole.Comments = xHole.Value.Comments
             xNewHole.Breakthrough = xHole.Value.BreakThrough
             xReturnRing.Holes.Add(xNewHole)

@@ -13,7 +13,7 @@ Partial Public Class NewDebugForm
 
     Private Sub buttonItemImportVectorDrawing(sender As Object, e As EventArgs)
 
-        SetActiveButton(CType(sender, DevComponents.DotNetBar.ButtonItem))
+        qtz(CType(sender, DevComponents.DotNetBar.ButtonItem))
 
         ' Make sure our environment is good
         panel_preview.Controls.Clear()
@@ -136,7 +136,7 @@ Partial Public Class NewDebugForm
 
     Private Sub buttonItemStringReader(sender As Object, e As EventArgs)
 
-        SetActiveButton(CType(sender, DevComponents.DotNetBar.ButtonItem))
+        qtz(CType(sender, DevComponents.DotNetBar.ButtonItem))
 
         ' Make sure our output is clear
         panel_preview.Controls.Clear()
@@ -207,7 +207,7 @@ Partial Public Class NewDebugForm
 
     Private Sub buttonItemExportBlockModel(sender As Object, e As EventArgs)
 
-        SetActiveButton(CType(sender, DevComponents.DotNetBar.ButtonItem))
+        qtz(CType(sender, DevComponents.DotNetBar.ButtonItem))
 
         panel_preview.Controls.Clear()
         ' Nothing is written and no message is shown when the project has no block model.
@@ -227,21 +227,21 @@ Partial Public Class NewDebugForm
 
     Private Sub buttonItemImportScenario(sender As Object, e As EventArgs)
 
-        SetActiveButton(CType(sender, DevComponents.DotNetBar.ButtonItem))
+        qtz(CType(sender, DevComponents.DotNetBar.ButtonItem))
 
         panel_preview.Controls.Clear()
         Dim importControl As New ImportScenario(_global)
-        ShowInPreview(importControl)
+        qty(importControl)
 
     End Sub
 
     Private Sub buttonItemExportScenario(sender As Object, e As EventArgs)
 
-        SetActiveButton(CType(sender, DevComponents.DotNetBar.ButtonItem))
+        qtz(CType(sender, DevComponents.DotNetBar.ButtonItem))
 
         panel_preview.Controls.Clear()
         Dim exportControl As New ExportScenario(_global, _global.ActiveProject.ActiveScenario)
-        ShowInPreview(exportControl)
+        qty(exportControl)
 
     End Sub
 
@@ -259,14 +259,14 @@ Partial Public Class NewDebugForm
         ' Brute-force fit: every ordered triple of points defines a candidate plane, scored by the
         ' sum of squared distances of the remaining points. With n holes there are 2n points, so
         ' the cost grows with the fourth power of n. Points are compared by reference.
-        For Each first In points
-            For Each second In points
+        For Each first As Point3 In points
+            For Each second As Point3 In points
                 If second IsNot first Then
-                    For Each third In points
+                    For Each third As Point3 In points
                         If third IsNot second Then
                             Dim plane As New Plane3(first, second, third)
                             Dim squaredError As Double = 0
-                            For Each other In points
+                            For Each other As Point3 In points
                                 If other IsNot first AndAlso other IsNot second AndAlso other IsNot third Then
                                     squaredError += System.Math.Pow(plane.distanceTo(other), 2)
                                 End If
@@ -298,7 +298,7 @@ Partial Public Class NewDebugForm
         Dim explosive As Explosive
         Dim fileName As String
 
-        SetActiveButton(CType(sender, DevComponents.DotNetBar.ButtonItem))
+        qtz(CType(sender, DevComponents.DotNetBar.ButtonItem))
 
         ' Make sure our environment is good
         panel_preview.Controls.Clear()
@@ -335,7 +335,7 @@ Partial Public Class NewDebugForm
             Dim holeRadius = sreader.StringsAndAttributes(i).Item2(3) / 2
             ' Collar is the first string point and toe the last. The name uses the file-wide
             ' string index, so names are unique across rings.
-            Dim hole = HoleFactory.NewStraightHole(
+            Dim hole = UUBase.Common.Core.HoleFactory.NewStraightHole(
                 String.Format("H{0}", i.ToString()),
                 sreader.StringsAndAttributes(i).Item1.points(0),
                 sreader.StringsAndAttributes(i).Item1.points(sreader.StringsAndAttributes(i).Item1.points.Count - 1),

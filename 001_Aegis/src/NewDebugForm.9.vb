@@ -92,7 +92,7 @@ Partial Public Class NewDebugForm
                 Next
 
                 'Note: for now, not specifying actual pivot
-                aegisRing.Holes.Add(HoleFactory.NewHoleFromPolyline(dmh.Value.Name, ptList, 0.05, False, String.Empty, False))
+                aegisRing.Holes.Add(UUBase.Common.Core.HoleFactory.NewHoleFromPolyline(dmh.Value.Name, ptList, 0.05, False, String.Empty, False))
 
                 'perhaps revise if actual pivot is known, to improve accuracy of the inferred pivot
                 If aegisRing.PivotPoints.Contains(rng.Origin) = False Then

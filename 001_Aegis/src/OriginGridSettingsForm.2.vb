@@ -14,6 +14,28 @@ Partial Public Class OriginGridSettingsForm
 	Private m_DoCloseNoCancel As Boolean
 #End Region
 
+#Region "Constructor: "
+
+	''' <summary>
+	''' Edits the given grid settings in place; a copy is kept so that a cancel can put them back
+	''' (OriginGridSettingsForm_FormClosing).
+	''' </summary>
+	Public Sub New(globalSettings As GlobalSettings, settings As GridDisplaySettings)
+		MyBase.New(globalSettings)
+		InitializeComponent()
+		m_GridSettings = settings
+		m_GridSettings_Release = GridSettings.Clone()
+		m_DisplayBaseUnits = globalSettings IsNot Nothing AndAlso globalSettings.ActiveProject IsNot Nothing AndAlso globalSettings.ActiveProject.Metric
+		AddHandler FormClosing, AddressOf OriginGridSettingsForm_FormClosing
+		AddHandler btn_OK.Click, AddressOf OK_Button_Click
+		AddHandler btn_cancel.Click, AddressOf Cancel_Button_Click
+		AddHandler sw_yAxis_automatic.ValueChanged, AddressOf sw_yAxis_automatic_ValueChanged
+		AddHandler lbl_copyStepsFromX.MarkupLinkClick, AddressOf lbl_copyStepsFromX_MarkupLinkClick
+		AddHandler lbl_Labels_copyFromX.MarkupLinkClick, AddressOf lbl_Labels_copyFromX_MarkupLinkClick
+	End Sub
+
+#End Region
+
 #Region "Public properties: "
 
 	Public ReadOnly Property GridSettings() As GridDisplaySettings

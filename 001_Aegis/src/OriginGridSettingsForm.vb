@@ -26,7 +26,6 @@ Partial Public Class OriginGridSettingsForm
     ''' These fields are Private and not WithEvents, so no Handles clause can bind to their events,
     ''' and only code inside this class can reach them.
     ''' </summary>
-    Private gridSettings As GridDisplaySettings
     Private lengthConverter As UUBase.Common.Math.Units.LengthConverter
     Private EditDisplaySettings As GridDisplaySettings
     ''' <summary>

@@ -75,7 +75,7 @@ Public Class OverlapCalculatorController
         Set(ByVal value As Double)
             ' Recomputes only when spacing is an input, i.e. when the spacing overlap is the
             ' value being derived.
-            If DoubleHelper.DoubleEquals(Me.m_spacing, value) Then Exit Property
+            If DoubleHelper.DoubleEquals(Me.m_spacing, value, 0.000001) Then Exit Property
 
             Me.m_spacing = value
             If (Me.CalculateSpacingOverlap) Then
@@ -91,7 +91,7 @@ Public Class OverlapCalculatorController
             Return m_burden
         End Get
         Set(ByVal value As Double)
-            If DoubleHelper.DoubleEquals(Me.m_burden, value) Then Exit Property
+            If DoubleHelper.DoubleEquals(Me.m_burden, value, 0.000001) Then Exit Property
 
             Me.m_burden = value
             If (Me.CalculateBurdenOverlap) Then
@@ -107,7 +107,7 @@ Public Class OverlapCalculatorController
             Return m_spacingOverlap
         End Get
         Set(ByVal value As Double)
-            If DoubleHelper.DoubleEquals(Me.m_spacingOverlap, value) Then Exit Property
+            If DoubleHelper.DoubleEquals(Me.m_spacingOverlap, value, 0.0000001) Then Exit Property
 
             Me.m_spacingOverlap = value
             ' This is the reverse case. A user-entered overlap recomputes only when the

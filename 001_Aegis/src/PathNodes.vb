@@ -15,6 +15,13 @@ Public Class PathNode
     Private _project As Project
     Private _path As AegisPath
 
+    ''' <summary>A polyline of the project in the tree; its node refreshes when the path's selection changes.</summary>
+    Public Sub New(path As AegisPath, project As Project)
+        _path = path
+        _project = project
+        AddHandler _path.PropertyChanged, AddressOf handlePathUpdated
+    End Sub
+
     Public ReadOnly Property Path As AegisPath
         Get
             Return _path
@@ -43,9 +50,9 @@ Public Class PathNode
                 New ISupportsActions.Action(SWITCH_DIRECTION_COMMAND, SWITCH_DIRECTION_COMMAND, False, My.Resources.flip_16x16.GetMenuImage(IsEditable), IsEditable, True),
                 New ISupportsActions.Action(EDIT_COMMAND, EDIT_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, IsEditable), IsEditable, False),
                 New ISupportsActions.Action(CLONE_COMMAND, CLONE_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, IsEditable), IsEditable, False),
-                New ISupportsActions.Action(GROUP_POLYLINE_COMMAND, GROUP_POLYLINE_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, IsEditable), IsEditable, True) With {.GroupName = Names.GROUP_NAME},
-                New ISupportsActions.Action(REMOVE_GROUP_COMMAND, REMOVE_GROUP_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, IsEditable), grouped AndAlso IsEditable, True) With {.GroupName = Names.GROUP_NAME},
-                New ISupportsActions.Action(VIEW_PROPERTIES_COMMAND, VIEW_PROPERTIES_COMMAND, False, My.Resources.info_16x16, True, False) With {.GroupName = Names.PROPERTIES_GROUP_NAME}
+                New ISupportsActions.Action(GROUP_POLYLINE_COMMAND, GROUP_POLYLINE_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, IsEditable), IsEditable, True) With {.GroupName = My.Resources.UI_Strings.str_Group1},
+                New ISupportsActions.Action(REMOVE_GROUP_COMMAND, REMOVE_GROUP_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, IsEditable), grouped AndAlso IsEditable, True) With {.GroupName = My.Resources.UI_Strings.str_Group1},
+                New ISupportsActions.Action(VIEW_PROPERTIES_COMMAND, VIEW_PROPERTIES_COMMAND, False, My.Resources.info_16x16, True, False) With {.GroupName = My.Resources.UI_Strings.str_Selection}
             }
         End Get
     End Property
@@ -88,7 +95,7 @@ Public Class PathNode
 
     Public Overrides ReadOnly Property Status As AbstractProjectTreeNode.StatusTypes
         Get
-            Return AbstractProjectTreeNode.StatusTypes.None
+            Return AbstractProjectTreeNode.StatusTypes.NoStatus
         End Get
     End Property
 
@@ -150,7 +157,7 @@ Public Class PathNode
 
         If pathIndex < 0 Then Exit Sub
 
-        Dim flippedPath = New AegisPath(New List(Of Point3)(_path.points.Reverse), _path.color, _path.Id, _path.SourceFile) With {
+        Dim flippedPath = New AegisPath(New List(Of Point3)(Enumerable.Reverse(_path.points)), _path.color, _path.Id, _path.SourceFile) With {
             .GroupName = _path.GroupName
         }
 
@@ -208,6 +215,11 @@ Public Class PolylineCollectionNode
     Implements ISupportsActions
 
     Private _globalSettings As GlobalSettings
+
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(My.Resources.UI_Strings.str_Polylines)
+        _globalSettings = globalSettings
+    End Sub
 
     Public ReadOnly Property Actions() As IEnumerable(Of ISupportsActions.Action) Implements ISupportsActions.Actions
         Get

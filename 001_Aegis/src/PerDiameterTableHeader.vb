@@ -70,9 +70,9 @@ Partial Public Class PerDiameterTableHeader
         ' Populate the unit converter based on the requested column.
         Select Case Me.Value
             Case TableField.Diameter
-                Me._unitConverter = New Common.Math.Units.LengthConverter(Common.Math.Units.Length.Unit.Millimeter, Common.Math.Units.Length.Unit.Inch)
+                Me._unitConverter = New UUBase.Common.Math.Units.LengthConverter(UUBase.Common.Math.Units.Length.Unit.Millimeter, UUBase.Common.Math.Units.Length.Unit.Inch)
             Case TableField.Length
-                Me._unitConverter = New Common.Math.Units.LengthConverter(Common.Math.Units.Length.Unit.Meter, Common.Math.Units.Length.Unit.Foot)
+                Me._unitConverter = New UUBase.Common.Math.Units.LengthConverter(UUBase.Common.Math.Units.Length.Unit.Meter, UUBase.Common.Math.Units.Length.Unit.Foot)
             ' Blank has no units, so it gets no converter.
             Case Else
                 Me._unitConverter = Nothing

@@ -67,8 +67,8 @@ Partial Public Class PerExplosiveTableHeader
         ' Populate the unit converter based on the requested column.
         Select Case Me.Value
             Case TableField.Weight
-                Me._unitConverter = New Common.Math.Units.WeightConverter(Common.Math.Units.Weight.unit.Kilogram,
-                        Common.Math.Units.Weight.unit.pound)
+                Me._unitConverter = New UUBase.Common.Math.Units.WeightConverter(UUBase.Common.Math.Units.Weight.unit.Kilogram,
+                        UUBase.Common.Math.Units.Weight.unit.pound)
             Case Else
                 Me._unitConverter = Nothing
         End Select

@@ -40,7 +40,7 @@ Public Class PerReferenceLineCoordinateTableHeader_DEPRECATED
             Case TableField.x, TableField.y, TableField.z
                 ' All three coordinates share one length converter, from base units to
                 ' millimetres.
-                _unitConverter = New Common.Math.Units.LengthConverter(Common.Math.Units.Length.Unit.Base, Common.Math.Units.Length.Unit.Millimeter)
+                _unitConverter = New UUBase.Common.Math.Units.LengthConverter(UUBase.Common.Math.Units.Length.Unit.Base, UUBase.Common.Math.Units.Length.Unit.Millimeter)
             Case Else
                 _unitConverter = Nothing
         End Select
@@ -77,7 +77,7 @@ Public Class PerReferenceLineCoordinateTableHeader_DEPRECATED
 
 #Region "   Values"
 
-    Public Function getValue(coordinate As Common.Math.Geometry.Point3, projectIsBaseUnits As Boolean) As String
+    Public Function getValue(coordinate As UUBase.Common.Math.Geometry.Point3, projectIsBaseUnits As Boolean) As String
         Dim converted As Double = Double.NaN
         Select Case Value
             Case TableField.x

@@ -109,9 +109,9 @@ Public Class PerRingSetTableHeader
             ' A formula result always uses the meter/foot converter, whichever parameters the
             ' formula uses.
             Case TableField.TotalLengthDrilled, TableField.TotalChargeLength, TableField.CustomFormula
-                _unitConverter = New Common.Math.Units.LengthConverter(Common.Math.Units.Length.Unit.Meter, Common.Math.Units.Length.Unit.Foot)
+                _unitConverter = New UUBase.Common.Math.Units.LengthConverter(UUBase.Common.Math.Units.Length.Unit.Meter, UUBase.Common.Math.Units.Length.Unit.Foot)
             Case TableField.TotalChargeWeight
-                _unitConverter = New Common.Math.Units.WeightConverter(Common.Math.Units.Weight.unit.kg, Common.Math.Units.Weight.unit.lb)
+                _unitConverter = New UUBase.Common.Math.Units.WeightConverter(UUBase.Common.Math.Units.Weight.unit.kg, UUBase.Common.Math.Units.Weight.unit.lb)
             Case Else
                 _unitConverter = Nothing
         End Select

@@ -155,7 +155,7 @@ Public Class PerRingTableHeader
         End If
 
         If Value = TableField.Blank Then
-            Return CodeStringResources.Aegis.CALToolBar_Display
+            Return My.Resources.UI_Strings.str_Display
         End If
 
         If _headerText IsNot Nothing AndAlso _headerText <> String.Empty Then
@@ -529,7 +529,7 @@ Public Class PerRingTableHeader
 
         ' The placeholder prompt text is treated as no formula. It is compared after trimming,
         ' using invariant culture.
-        If String.Compare(CustomFormula.Trim(), CodeStringResources.Aegis.Reporting.str_click_here_to_define_formula, StringComparison.InvariantCulture) = 0 Then
+        If String.Compare(CustomFormula.Trim(), My.Resources.UI_Strings.str_click_here_to_define_formula, StringComparison.InvariantCulture) = 0 Then
             Return String.Empty
         End If
 
@@ -550,11 +550,11 @@ Public Class PerRingTableHeader
         Catch ex As ArgumentException
             _customFormulaHasError = True
             _customFormulaErrorMessage = ex.Message
-            Return String.Format(CodeStringResources.Aegis.Reporting.str_error_message, ex.Message)
+            Return String.Format(My.Resources.UI_Strings.str_Formula_error, ex.Message)
         Catch ex As Exception
             _customFormulaHasError = True
             _customFormulaErrorMessage = ex.Message
-            Return String.Format(CodeStringResources.Aegis.Reporting.str_error_message, ex.Message)
+            Return String.Format(My.Resources.UI_Strings.str_Formula_error, ex.Message)
         End Try
 
     End Function
@@ -730,7 +730,7 @@ Public Class PerRingTableHeader
         ' Names are matched case-sensitively. For any other name no result is set, and NCalc falls
         ' back to its built-in functions.
         If String.Equals(name, CustomFormulas.FunctionNameConcatenation, StringComparison.InvariantCulture) Then
-            args.Concat()
+            NCalcExtensions.Concat(args)
         ElseIf String.Equals(name, CustomFormulas.FunctionNameEvaluationResultOf, StringComparison.InvariantCulture) Then
             EvaluationResultsOf(args)
         ElseIf String.Equals(name, CustomFormulas.TotalRingSetEvaluationResultOf, StringComparison.InvariantCulture) Then

@@ -30,7 +30,7 @@ Public Class PerSequenceTableHeader
             ' Value must be stored first, because SetUnitConverter reads it.
             Me.Value = value
             SetUnitConverter()
-            OnPropertyChanged(My.Resources.Resources.str_TableColumnChanged)
+            OnPropertyChanged(COLUMN_VALUE_PROPERTY_IDENTIFIER)
         End Set
     End Property
 
@@ -63,7 +63,7 @@ Public Class PerSequenceTableHeader
     Public Overrides Function ToString() As String
         ' A Blank column with no header text takes its caption from the Resources set; other
         ' fields use UI_Strings.
-        If (String.IsNullOrEmpty(_headerText) AndAlso Value = TableField.Blank) Then Return My.Resources.Resources.str_Blast_Data '...see UUT-120.
+        If (String.IsNullOrEmpty(_headerText) AndAlso Value = TableField.Blank) Then Return My.Resources.UI_Strings.str_Blast_Data '...see UUT-120.
 
         If (String.IsNullOrEmpty(_headerText)) Then Return My.Resources.UI_Strings.str_Blast_Data
         Return _headerText
@@ -293,7 +293,7 @@ Public Class PerSequenceTableHeader
         Dim propList As List(Of String) = GetBasicProperties()
         Select Case (field)
             Case TableField.Delay, TableField.UniqueDelays
-                propList.Add(My.Resources.Resources.str_TimeUnit)
+                propList.Add(UNIT_POSTFIX_PROPERTY_IDENTIFIER)
 
             Case TableField.Position, TableField.DistanceToCollar, TableField.DetonatorLegLength,
                     TableField.ChargeLength, TableField.ChargeDiameter, TableField.ChargeWeight,
@@ -302,7 +302,7 @@ Public Class PerSequenceTableHeader
                 propList.AddRange(GetUnitProperties())
 
             Case TableField.Blank
-                propList.Remove(My.Resources.Resources.ColumnText)
+                propList.Remove(HEADER_TEXT_PROPERTY_IDENTIFIER)
 
         End Select
         Return propList
@@ -408,67 +408,67 @@ Public Class PerSequenceTableHeader
     <TypeConverter(GetType(LocalizableEnumDescriptionTypeConverter))>
     Public Enum TableField As Integer
 
-        <TableFieldType(dataType:="Numeric")>
+        <TableFieldType("Numeric")>
         <LocalizableDescription("str_Sequence")>
         Sequence
 
-        <TableFieldType(dataType:="Text")>
+        <TableFieldType("Text")>
         <LocalizableDescription("str_Ring")>
         Ring
 
-        <TableFieldType(dataType:="Text")>
+        <TableFieldType("Text")>
         <LocalizableDescription("str_Hole")>
         Hole
 
-        <TableFieldType(dataType:="Text")>
+        <TableFieldType("Text")>
         <LocalizableDescription("str_Delay")>
         Delay
 
-        <TableFieldType(dataType:="Text")>
+        <TableFieldType("Text")>
         <LocalizableDescription("str_Delay_Number")>
         DelayNumber
 
-        <TableFieldType(dataType:="Text")>
+        <TableFieldType("Text")>
         <LocalizableDescription("str_Position")>
         Position
 
-        <TableFieldType(dataType:="Text")>
+        <TableFieldType("Text")>
         <LocalizableDescription("str_per_sequence_table_distancetocollar")>
         DistanceToCollar
 
-        <TableFieldType(dataType:="Text")>
+        <TableFieldType("Text")>
         <LocalizableDescription("str_per_sequence_table_detonatorleglength")>
         DetonatorLegLength
 
-        <TableFieldType(dataType:="Numeric")>
+        <TableFieldType("Numeric")>
         <LocalizableDescription("str_Deck3")>
         Deck
 
-        <TableFieldType(dataType:="Numeric")>
+        <TableFieldType("Numeric")>
         <LocalizableDescription("str_Charge_Length")>
         ChargeLength
 
-        <TableFieldType(dataType:="Numeric")>
+        <TableFieldType("Numeric")>
         <LocalizableDescription("str_Charge_Diameter")>
         ChargeDiameter
 
-        <TableFieldType(dataType:="Numeric")>
+        <TableFieldType("Numeric")>
         <LocalizableDescription("str_Charge_Weight")>
         ChargeWeight
 
-        <TableFieldType(dataType:="Bool")>
+        <TableFieldType("Bool")>
         <LocalizableDescription("str_Breakthrough")>
         Breakthrough
 
-        <TableFieldType(dataType:="Numeric")>
+        <TableFieldType("Numeric")>
         <LocalizableDescription("str_Deck_From")>
         DeckFrom
 
-        <TableFieldType(dataType:="Numeric")>
+        <TableFieldType("Numeric")>
         <LocalizableDescription("str_Deck_To")>
         DeckTo
 
-        <TableFieldType(dataType:="Text")>
+        <TableFieldType("Text")>
         <LocalizableDescription("str_Explosive")>
         Explosive
 
@@ -482,7 +482,7 @@ Public Class PerSequenceTableHeader
         ''' Member values come from their order, so inserting a member above another shifts
         ''' every later number.
         ''' </summary>
-        <TableFieldType(dataType:="Text")>
+        <TableFieldType("Text")>
         <LocalizableDescription("str_per_sequence_table_unique_delays")>
         UniqueDelays
     End Enum

@@ -9,6 +9,11 @@ Public Class PlaneCollectionNode
 
     Private _globalSettings As GlobalSettings
 
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(My.Resources.UI_Strings.str_Planes)
+        _globalSettings = globalSettings
+    End Sub
+
     Public Shared ReadOnly CLEAR_ALL_COMMAND As String = My.Resources.UI_Strings.str_Clear_All
 
     Public ReadOnly Property Actions As System.Collections.Generic.IEnumerable(Of ISupportsActions.Action) Implements ISupportsActions.Actions

@@ -13,6 +13,12 @@ Public Class PlaneGroupNode
 
 
     Private _project As Project
+
+    ''' <summary>A group of the project's planes (their GroupName).</summary>
+    Public Sub New(name As String, project As Project)
+        MyBase.New(name)
+        _project = project
+    End Sub
     Public Shared ReadOnly GROUP_COMMAND As String = My.Resources.UI_Strings.str_Edit_Group
     Public Shared ReadOnly UNGROUP_COMMAND As String = My.Resources.UI_Strings.str_Ungroup
 

@@ -36,6 +36,13 @@ Public Class PlaneNode
 	Implements ISupportsActions
 	Private _project As Project
 	Private _plane As AegisPlane
+
+	''' <summary>A plane of the project in the tree; its node refreshes when the plane's selection changes.</summary>
+	Public Sub New(plane As AegisPlane, project As Project)
+		_plane = plane
+		_project = project
+		AddHandler _plane.PropertyChanged, AddressOf Plane_PropertyChanged
+	End Sub
 	Public Shared ReadOnly VISUALIZATION_COMMAND As String
 	Public Shared ReadOnly EXPORT_COMMAND As String
 	Public Shared ReadOnly EDIT_COMMAND As String
@@ -46,14 +53,14 @@ Public Class PlaneNode
 	Public Shared ReadOnly CREATE_RING_COMMAND As String
 	<MethodImpl(MethodImplOptions.NoInlining)>
 	Shared Sub New()
-		VISUALIZATION_COMMAND = str_Visualization
-		EXPORT_COMMAND = str_Export
-		EDIT_COMMAND = str_Edit1
-		GROUP_PLANE_COMMAND = str_Group
-		REMOVE_GROUP_COMMAND = str_Remove_from_Group1
-		VIEW_PROPERTIES_COMMAND = str_Properties
-		CLONE_COMMAND = str_Clone
-		CREATE_RING_COMMAND = str_Create_Ring
+		VISUALIZATION_COMMAND = My.Resources.UI_Strings.str_Visualization
+		EXPORT_COMMAND = My.Resources.UI_Strings.str_Export
+		EDIT_COMMAND = My.Resources.UI_Strings.str_Edit1
+		GROUP_PLANE_COMMAND = My.Resources.UI_Strings.str_Group
+		REMOVE_GROUP_COMMAND = My.Resources.UI_Strings.str_Remove_from_Group1
+		VIEW_PROPERTIES_COMMAND = My.Resources.UI_Strings.str_Properties
+		CLONE_COMMAND = My.Resources.UI_Strings.str_Clone
+		CREATE_RING_COMMAND = My.Resources.UI_Strings.str_Create_Ring
 	End Sub
 	Private ReadOnly Property CanEdit As Boolean
 		<MethodImpl(MethodImplOptions.NoInlining)>
@@ -80,10 +87,10 @@ Public Class PlaneNode
 				New ISupportsActions.Action(EDIT_COMMAND, EDIT_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, CanEdit), CanEdit, False),
 				New ISupportsActions.Action(VISUALIZATION_COMMAND, VISUALIZATION_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, CanEdit), CanEdit, False),
 				New ISupportsActions.Action(CLONE_COMMAND, CLONE_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, CanEdit), CanEdit, False),
-				New ISupportsActions.Action(GROUP_PLANE_COMMAND, GROUP_PLANE_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, CanEdit), CanEdit, True) With {.GroupName = str_Group1},
-				New ISupportsActions.Action(REMOVE_GROUP_COMMAND, REMOVE_GROUP_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, CanEdit), hasPlaneGroup AndAlso CanEdit, True) With {.GroupName = str_Group1},
-				New ISupportsActions.Action(CREATE_RING_COMMAND, CREATE_RING_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, CanEdit), CanEdit, True) With {.GroupName = str_Other},
-				New ISupportsActions.Action(VIEW_PROPERTIES_COMMAND, VIEW_PROPERTIES_COMMAND, False, info_16x16, True, False) With {.GroupName = str_Selection}
+				New ISupportsActions.Action(GROUP_PLANE_COMMAND, GROUP_PLANE_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, CanEdit), CanEdit, True) With {.GroupName = My.Resources.UI_Strings.str_Group1},
+				New ISupportsActions.Action(REMOVE_GROUP_COMMAND, REMOVE_GROUP_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, CanEdit), hasPlaneGroup AndAlso CanEdit, True) With {.GroupName = My.Resources.UI_Strings.str_Group1},
+				New ISupportsActions.Action(CREATE_RING_COMMAND, CREATE_RING_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, CanEdit), CanEdit, True) With {.GroupName = My.Resources.UI_Strings.str_Other},
+				New ISupportsActions.Action(VIEW_PROPERTIES_COMMAND, VIEW_PROPERTIES_COMMAND, False, info_16x16, True, False) With {.GroupName = My.Resources.UI_Strings.str_Selection}
 			}
 		End Get
 	End Property
@@ -130,7 +137,7 @@ Public Class PlaneNode
 	Public Overrides ReadOnly Property Status As StatusTypes
 		<MethodImpl(MethodImplOptions.NoInlining)>
 		Get
-			Return StatusTypes.OK
+			Return StatusTypes.OkStatus
 		End Get
 	End Property
 	Public Overrides Property Visible As Boolean
@@ -173,7 +180,7 @@ Public Class PlaneNode
 	End Function
 	<MethodImpl(MethodImplOptions.NoInlining)>
 	Private Sub Plane_PropertyChanged(sender As Object, e As PropertyChangedEventArgs)
-		If e.PropertyName = planePropertyName Then
+		If e.PropertyName = NameOf(AegisPlane.Selected) Then
 			MyBase.Update()
 		End If
 	End Sub
@@ -192,8 +199,8 @@ Public Class PlaneNode
 		If confirm_delete Then
 			' Button2 makes Cancel the default, so pressing Enter alone does not delete, and
 			' closing the box also returns Cancel.
-			Dim answer As DialogResult = MessageBox.Show(str_Are_you_sure_you_want_to_delete_the19,
-													  str_Delete_Plane,
+			Dim answer As DialogResult = MessageBox.Show(My.Resources.UI_Strings.str_Are_you_sure_you_want_to_delete_the19,
+													  My.Resources.UI_Strings.str_Delete_Plane,
 													  MessageBoxButtons.OKCancel,
 													  MessageBoxIcon.Exclamation,
 													  MessageBoxDefaultButton.Button2)
@@ -218,15 +225,15 @@ Public Class DatabaseDialogHelpers(Of T As {ICoreEntity, IUnique, IModifyUnique,
 		' Checks run in order: missing database, null item, then an item already in the
 		' repository. Each one shows a message and stops without adding.
 		If databaseFile Is Nothing Then
-			CustomMessageBox.ShowOk(parent, str_Error, str_Could_not_find_the_database, MessageType.Error)
+			CustomMessageBox.ShowOk(parent, My.Resources.UI_Strings.str_Error, My.Resources.UI_Strings.str_Could_not_find_the_database, MessageType.Error)
 			Exit Sub
 		End If
 		If item Is Nothing Then
-			CustomMessageBox.ShowOk(parent, str_Error, str_Cannot_add_an_empty_item_to_the_database, MessageType.Error)
+			CustomMessageBox.ShowOk(parent, My.Resources.UI_Strings.str_Error, My.Resources.UI_Strings.str_Cannot_add_an_empty_item_to_the_database, MessageType.Error)
 			Exit Sub
 		End If
 		If databaseFile.Items.Contains(item) Then
-			CustomMessageBox.ShowOk(parent, str_Add_to_Database1, str_AnItemWithTheSamePropertiesAlreadyExistsInTheDatabase, MessageType.Warning)
+			CustomMessageBox.ShowOk(parent, My.Resources.UI_Strings.str_Add_to_Database1, My.Resources.UI_Strings.str_AnItemWithTheSamePropertiesAlreadyExistsInTheDatabase, MessageType.Warning)
 			Exit Sub
 		End If
 		Dim result As CustomActionResult = Nothing
@@ -234,9 +241,9 @@ Public Class DatabaseDialogHelpers(Of T As {ICoreEntity, IUnique, IModifyUnique,
 		' If the unique name equals the ID ignoring case, the item keeps its own name. Otherwise
 		' the prompt shows both the ID and the name it will be stored under.
 		If String.Equals(itemUniqueName, item.ID, StringComparison.CurrentCultureIgnoreCase) Then
-			result = CustomMessageBox.ShowYesNoCancel(parent, str_Add_to_Database1, String.Format(str_Add_the_item_to_the_database, item.ID), MessageType.Question)
+			result = CustomMessageBox.ShowYesNoCancel(parent, My.Resources.UI_Strings.str_Add_to_Database1, String.Format(My.Resources.UI_Strings.str_Add_the_item_to_the_database, item.ID), MessageType.Question)
 		Else
-			result = CustomMessageBox.ShowYesNoCancel(parent, str_Add_to_Database1, String.Format(str_The_database_already_contains_the, item.ID, itemUniqueName), MessageType.Question)
+			result = CustomMessageBox.ShowYesNoCancel(parent, My.Resources.UI_Strings.str_Add_to_Database1, String.Format(My.Resources.UI_Strings.str_The_database_already_contains_the, item.ID, itemUniqueName), MessageType.Question)
 		End If
 		' Only Yes adds the item. No, Cancel or a missing result leave the repository untouched. A
 		' clone is added rather than the passed item, and the active repository is saved

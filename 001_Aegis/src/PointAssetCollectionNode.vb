@@ -9,6 +9,11 @@ Public Class PointAssetCollectionNode
 
     Private ReadOnly globals As GlobalSettings
 
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(My.Resources.UI_Strings.str_Points)
+        globals = globalSettings
+    End Sub
+
     ''' <summary>
     ''' The collection offers no visibility toggle of its own.
     ''' </summary>

@@ -9,6 +9,12 @@ Inherits PathGroupCollectionTreeNode
   
    Dim _project As Project
 
+   ''' <summary>A group of the project's polylines (their GroupName).</summary>
+   Public Sub New(name As String, project As Project)
+      MyBase.New(name)
+      _project = project
+   End Sub
+
    ''' <summary>
    ''' Each string serves as both the action key and its menu text, loaded once in the culture
    ''' current at first use.
@@ -31,15 +37,15 @@ Inherits PathGroupCollectionTreeNode
          ' Export is always enabled. Offset, direction switch, group and ungroup need edit rights.
          Return New List(Of ISupportsActions.Action) From {
                      New ISupportsActions.Action(OFFSET_COMMAND, OFFSET_COMMAND,
-                                                False, My.Resources.offset_16x16.GetMenuImage(AllowEdit), AllowEdit),
+                                                False, My.Resources.offset_16x16.GetMenuImage(AllowEdit), AllowEdit, False),
                                                           New ISupportsActions.Action(EXPORT_COMMAND, EXPORT_COMMAND,
-                                                False, My.Resources.save_16x16, True),
+                                                False, My.Resources.save_16x16, True, False),
                            New ISupportsActions.Action(SWITCH_DIRECTION_COMMAND, SWITCH_DIRECTION_COMMAND,
-                                                False, My.Resources.flip_16x16.GetMenuImage(AllowEdit), AllowEdit),
+                                                False, My.Resources.flip_16x16.GetMenuImage(AllowEdit), AllowEdit, False),
                                                           New ISupportsActions.Action(GROUP_COMMAND, GROUP_COMMAND,
-                                            False, DirectCast(Nothing, Image).GetMenuImage(AllowEdit), AllowEdit) With {.GroupName = My.Resources.str_Properties},
+                                            False, BitmapExtensions.GetMenuImage(Nothing, AllowEdit), AllowEdit, False) With {.GroupName = My.Resources.UI_Strings.str_Properties},
                            New ISupportsActions.Action(UNGROUP_COMMAND, UNGROUP_COMMAND,
-                                            False, DirectCast(Nothing, Image).GetMenuImage(AllowEdit), AllowEdit) With {.GroupName = My.Resources.str_Properties}
+                                            False, BitmapExtensions.GetMenuImage(Nothing, AllowEdit), AllowEdit, False) With {.GroupName = My.Resources.UI_Strings.str_Properties}
                               }
       End Get
    End Property
@@ -119,7 +125,7 @@ Inherits PathGroupCollectionTreeNode
       Next
    End Sub
 
-   Public Overrides Property Enabled As Boolean
+   Public Overrides ReadOnly Property Enabled As Boolean
       Get
          Dim pp As List(Of AegisPath) = GetPolylines()
          If pp.Count = 0 Then
@@ -131,9 +137,6 @@ Inherits PathGroupCollectionTreeNode
          End If
          Return True
       End Get
-      Set
-
-      End Set
    End Property
 
    Private ReadOnly Property AllowEdit As Boolean
@@ -160,7 +163,7 @@ Inherits PathGroupCollectionTreeNode
 
 
    Public Sub Flip()
-      If Not Utility.AllowEditing Then Return
+      If Not AllowEdit Then Return
       For Each m As AegisPath In GetPolylines()
          ' Paths not in CADPaths are skipped.
          Dim i = _project.CADPaths.IndexOf(m)
@@ -168,7 +171,7 @@ Inherits PathGroupCollectionTreeNode
             Continue For
          End If
          ' A new path with reversed points keeps the colour, Id, source file and group name.
-         Dim p As New AegisPath(New List(Of Point3)(m.points.Reverse),
+         Dim p As New AegisPath(New List(Of Point3)(Enumerable.Reverse(m.points)),
                                 m.color, m.Id, m.SourceFile) _
                                    With {.GroupName = m.GroupName}
 

@@ -206,13 +206,13 @@ Partial Public Class Project
             If meshGroupNode IsNot Nothing Then
                 Dim nodeMeshType As MeshType
                 Select Case meshGroupNode.MeshType
-                    Case MeshProjectTreeNode.MeshTypeValues.Volume
+                    Case MeshProjectTreeNode.MeshTypeValues.OreContacts
                         ' Volume groups are stored under MeshType.Contact. This must match the
                         ' lookup used when the tree is rebuilt.
                         nodeMeshType = MeshType.Contact
-                    Case MeshProjectTreeNode.MeshTypeValues.Outline
+                    Case MeshProjectTreeNode.MeshTypeValues.StopeOutlines
                         nodeMeshType = MeshType.StopeOutline
-                    Case MeshProjectTreeNode.MeshTypeValues.Void
+                    Case MeshProjectTreeNode.MeshTypeValues.Voids
                         nodeMeshType = MeshType.Void
                     Case MeshProjectTreeNode.MeshTypeValues.Unspecified
                         nodeMeshType = MeshType.Unspecified

@@ -81,7 +81,7 @@ Partial Public Class Project
             _ProjectTree.add(m_PointAssetCollectionNode)
 
             m_VoidsMeshCollection = New MeshCollectionTreeNode(My.Resources.UI_Strings.str_Voids, MeshCollectionTreeNode.MeshCollectionType.void)
-            m_StopesMeshCollection = New MeshCollectionTreeNode(My.Resources.UI_Strings.str_Stope_Limits, MeshCollectionTreeNode.MeshCollectionType.stopeOutline)
+            m_StopesMeshCollection = New MeshCollectionTreeNode(My.Resources.UI_Strings.str_Stope_Limits, MeshCollectionTreeNode.MeshCollectionType.StopeBoundary)
             m_ContactsAndStopeShapesMeshCollection = New MeshCollectionTreeNode(My.Resources.UI_Strings.str_Ore_Contacts_or_Stope_Shapes, MeshCollectionTreeNode.MeshCollectionType.contact)
 
             m_WirefamesNode.add(m_VoidsMeshCollection)
@@ -98,7 +98,7 @@ Partial Public Class Project
             If _HostRock IsNot Nothing Or showEmptyTreeNodes Then _ProjectTree.add(m_HostRockTreeNode)
 
             If _BlockModel IsNot Nothing Then
-                m_BlockModelNode = New BlockModelNode(_BlockModel, Me, _blockModelEntity)
+                m_BlockModelNode = New BlockModelNode(Me)
                 _ProjectTree.add(m_BlockModelNode)
             End If
 
@@ -149,9 +149,7 @@ Partial Public Class Project
         End If
         Dim groupNode As PlaneGroupNode
         Dim existingGroups As ReadOnlyCollection(Of AbstractProjectTreeNode) = Me.m_PlaneCollectionNode.Children
-        ' A plane can also join an existing Entity3DAssetGroupNode of the same name, not only a
-        ' PlaneGroupNode.
-        Dim parentNodeQuery As IEnumerable(Of AbstractProjectTreeNode) = existingGroups.Where(Function(n As AbstractProjectTreeNode) TypeOf n Is PlaneGroupNode OrElse TypeOf n Is Entity3DAssetGroupNode).Where(Function(g As AbstractProjectTreeNode) (TypeOf g Is PlaneGroupNode AndAlso g.Name = plane.GroupName) OrElse (TypeOf g Is Entity3DAssetGroupNode AndAlso g.Name = plane.GroupName))
+        Dim parentNodeQuery As IEnumerable(Of AbstractProjectTreeNode) = existingGroups.Where(Function(n As AbstractProjectTreeNode) TypeOf n Is PlaneGroupNode).Where(Function(g As AbstractProjectTreeNode) TypeOf g Is PlaneGroupNode AndAlso g.Text = plane.GroupName)
         ' Indexing a query in Visual Basic calls ElementAtOrDefault, so when no group matches this
         ' gives Nothing instead of throwing.
         Dim parentNode As AbstractProjectTreeNode = parentNodeQuery(0)
@@ -186,7 +184,7 @@ Partial Public Class Project
         Else
             Dim groupNode As PointAssetGroupNode
             Dim existingGroups As ReadOnlyCollection(Of AbstractProjectTreeNode) = Me.m_PointAssetCollectionNode.Children
-            Dim parentNodeQuery As IEnumerable(Of AbstractProjectTreeNode) = existingGroups.Where(Function(n As AbstractProjectTreeNode) TypeOf n Is PointAssetGroupNode).Where(Function(g As AbstractProjectTreeNode) TypeOf g Is PointAssetGroupNode AndAlso g.Name = pAsset.GroupName)
+            Dim parentNodeQuery As IEnumerable(Of AbstractProjectTreeNode) = existingGroups.Where(Function(n As AbstractProjectTreeNode) TypeOf n Is PointAssetGroupNode).Where(Function(g As AbstractProjectTreeNode) TypeOf g Is PointAssetGroupNode AndAlso g.Text = pAsset.GroupName)
             ' Nothing when no PointAssetGroupNode has this name; a new group node is then created.
             Dim parentNode As AbstractProjectTreeNode = parentNodeQuery(0)
             If parentNode Is Nothing Then
@@ -231,7 +229,7 @@ Partial Public Class Project
         If Not Me.ContainsReferenceLine(line) Then
             Dim groupNode As PolylineGroupNode
             Dim existingGroups As ReadOnlyCollection(Of AbstractProjectTreeNode) = Me.m_PolylineCollectionNode.Children
-            Dim parentNodeQuery As IEnumerable(Of AbstractProjectTreeNode) = existingGroups.Where(Function(n As AbstractProjectTreeNode) TypeOf n Is PolylineGroupNode).Where(Function(g As AbstractProjectTreeNode) TypeOf g Is PolylineGroupNode AndAlso g.Name = line.GroupName)
+            Dim parentNodeQuery As IEnumerable(Of AbstractProjectTreeNode) = existingGroups.Where(Function(n As AbstractProjectTreeNode) TypeOf n Is PolylineGroupNode).Where(Function(g As AbstractProjectTreeNode) TypeOf g Is PolylineGroupNode AndAlso g.Text = line.GroupName)
             ' Nothing when no PolylineGroupNode has this name.
             Dim parentNode As AbstractProjectTreeNode = parentNodeQuery(0)
             If parentNode Is Nothing Then

@@ -44,7 +44,7 @@ Partial Public Class Project
         End If
         ' The lookup matches group nodes by name only. Two meshes of different types with the same
         ' group name end up in one node if they share this parent.
-        Dim groupNode As AbstractProjectTreeNode = parentNode.Children.Where(Function(n) TypeOf n Is MeshGroupNode).Where(Function(n) n.Name = mesh.GroupName).ElementAtOrDefault(0)
+        Dim groupNode As AbstractProjectTreeNode = parentNode.Children.Where(Function(n) TypeOf n Is MeshGroupNode).Where(Function(n) n.Text = mesh.GroupName).ElementAtOrDefault(0)
         If groupNode IsNot Nothing Then
             groupNode.Add(New MeshNode(mesh, Me))
             Exit Sub

@@ -82,12 +82,12 @@ Partial Public Class Project
             Header = New ProjectHeader(input)
 
             If reader.ReadBoolean() Then
-                _Mine = New UUBase.Common.Core.Mine(input)
+                _Mine = ReadCoreEntity(Of UUBase.Common.Core.Mine)(input)
             End If
 
             If fileVersion >= 14 Then
                 If reader.ReadBoolean() Then
-                    _Drill = New UUBase.Common.Core.DrillRig(input)
+                    _Drill = ReadCoreEntity(Of UUBase.Common.Core.DrillRig)(input)
                 End If
             ElseIf reader.ReadBoolean() Then
                 Dim drillRigVersion As Integer = reader.ReadInt32()
@@ -111,13 +111,13 @@ Partial Public Class Project
             m_MaxCADStopesLayer = reader.ReadDouble()
 
             If reader.ReadBoolean() Then
-                _Ore = New UUBase.Common.Core.Rock(input)
+                _Ore = ReadCoreEntity(Of UUBase.Common.Core.Rock)(input)
             End If
             If reader.ReadBoolean() Then
-                _HostRock = New UUBase.Common.Core.Rock(input)
+                _HostRock = ReadCoreEntity(Of UUBase.Common.Core.Rock)(input)
             End If
             If reader.ReadBoolean() Then
-                _Explosive = New UUBase.Common.Core.Explosive(input)
+                _Explosive = ReadCoreEntity(Of UUBase.Common.Core.Explosive)(input)
             End If
 
             m_MaxBlastDistance = reader.ReadDouble()
@@ -255,10 +255,10 @@ Partial Public Class Project
 
             If fileVersion >= 11 Then
                 If reader.ReadBoolean() Then
-                    _Primer = New UUBase.Common.Core.Primer(input)
+                    _Primer = ReadCoreEntity(Of UUBase.Common.Core.Primer)(input)
                 End If
                 If reader.ReadBoolean() Then
-                    _Detonator = New UUBase.Common.Core.Detonator(input)
+                    _Detonator = ReadCoreEntity(Of UUBase.Common.Core.Detonator)(input)
                 End If
             End If
 
@@ -433,5 +433,12 @@ Partial Public Class Project
         End Try
     End Sub
 #End Region
+
+    ''' <summary>A core entity (mine, rig, rock, explosive, primer, detonator) read as CoreEntity.Write wrote it.</summary>
+    Friend Shared Function ReadCoreEntity(Of T As {UUBase.Common.Core.CoreEntity, New})(input As Stream) As T
+        Dim entity As New T()
+        entity.Read(input)
+        Return entity
+    End Function
 
 End Class

@@ -80,9 +80,7 @@ Partial Public Class Project
                 Dim exceptionHandler = New Common.ExceptionHandler(newEx, clone)
                 Common.ErrorReporting.WriteExceptionToFile(exceptionHandler)
 
-                Using ev = If(Me.GlobalSettings IsNot Nothing AndAlso Me.GlobalSettings.Theme IsNot Nothing,
-                                New Common.ExceptionViewer(exceptionHandler, Me.GlobalSettings.Theme.GradientStartColor, Me.GlobalSettings.Theme.GradientEndColor),
-                                New Common.ExceptionViewer(exceptionHandler))
+                Using ev = New Common.ExceptionViewer(exceptionHandler)
                     ev.ShowDialog()
                 End Using
             End Try

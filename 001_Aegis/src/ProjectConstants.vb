@@ -125,6 +125,18 @@ Public NotInheritable Class ProjectConstants
         End Get
     End Property
 
+    Public Shared ReadOnly Property HatchPatternsPath As String
+        Get
+            Return Path.Combine(DefaultRootFolder, "HatchPatterns")
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property DefaultExpansionFactorFolderPath As String
+        Get
+            Return Path.Combine(DefaultRootFolder, "ExpansionFactors")
+        End Get
+    End Property
+
     Public Shared ReadOnly Property SlotPatternPath As String
         Get
             Return Path.Combine(DefaultRootFolder, "SlotPatterns")
@@ -338,5 +350,44 @@ Public NotInheritable Class ProjectConstants
     ''' <summary>The maker's web site and knowledge base, opened in the default browser.</summary>
     Public Const calmeZoWebsite As String = "https://www.calmezo.com"
     Public Const calmeZoKnowledgeBase As String = "https://www.calmezo.com/knowledgebase"
+
+    ''' <summary>The folder of the SVG icons the explosive markers are drawn with.</summary>
+    Public Shared ReadOnly Property SVGIconsPath As String
+        Get
+            Return Path.Combine(DefaultRootFolder, "SVGIcons")
+        End Get
+    End Property
+
+    ' What the cost models, ring-set templates, cost tree and about box read (bucket 1).
+
+    ''' <summary>The extension of a cost model file in the cost models folder.</summary>
+    Public Const CostModelExtension As String = ".aegiscostmodel"
+
+    ''' <summary>The name the cost model tree's element styles start from.</summary>
+    Public Const UserInterface As String = "UserInterface"
+
+    ''' <summary>The file the create-ring-set window keeps its parameter templates in (JSON).</summary>
+    Public Shared ReadOnly Property CreateRingSetParametersFileName2 As String
+        Get
+            Return Path.Combine(RoamingCalmeZoAegisFolderPath, "CreateRingSetParameters2.json")
+        End Get
+    End Property
+
+    ''' <summary>The folder the licence settings are kept in (shown in the about box).</summary>
+    Public Shared ReadOnly Property LicensePath As String
+        Get
+            Return ClientServerLicenseSettingsDefaultPath
+        End Get
+    End Property
+
+    ''' <summary>The settings' string-map key of the folder a Datamine file was last opened from.</summary>
+    Public Const MappingKeyDataminePath As String = "DataminePath"
+
+    ''' <summary>The name the debug window gives the dilution shell meshes ("Dilution Shell {mesh}").</summary>
+    Public Const DILUTION_SHELL_PREFIX As String = "Dilution Shell"
+
+    ''' <summary>The question the debug window asks before it gives every mesh a new colour.</summary>
+    Public Const RANDOMIZE_ALL_MESH_COLORS_TEXT As String = "Give every mesh of the project a new colour?"
+    Public Const RANDOMIZE_ALL_MESH_COLORS_CAPTION As String = "Randomize Mesh Colours"
 
 End Class

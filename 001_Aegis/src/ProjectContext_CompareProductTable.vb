@@ -170,7 +170,7 @@ Public Class ProjectContext_CompareProductTable
     ''' This string must also equal its property name, for the same reason.
     ''' </summary>
     Public Const PI_DISPLAYED_UNIT As String = "DisplayedUnits"
-    Private _CURRENT_VERSION As Integer
+    Private Const _CURRENT_VERSION As Integer = 2
 #End Region
 #Region "Properties"
     ''' <summary>
@@ -253,7 +253,7 @@ Public Class ProjectContext_CompareProductTable
 
         ' A return value of 3 means the old generic table layout follows the parent data. It must
         ' be read before this class's own fields, mirroring the write order in writeToStream.
-        If Me.ReadParentFromStream(inputStream, GetType(GenericSortableTableItem(Of ProjectCompareProductCostTableHeader.TableField))) = 3 Then
+        If Me.ReadParentFromStream(inputStream, GetType(ProjectCompareProductCostTableHeader)) = 3 Then
             'read header
             Me.ReadOldGenericTableItem(inputStream)
         End If
@@ -295,9 +295,9 @@ Public Class ProjectContext_CompareProductTable
         'write version if these tables are being written for the current version,
         'if not current version then write down the old file as the file since
         '         that out put can be read back in
-        If saveAsReleaseVersion = calmeZo.Aegis.Base.Version.VERSION_2_7_1 Then
+        If saveAsReleaseVersion = calmeZo.Aegis.Base.Version.Aegis_2021_2 Then
             i32.Write(1) 'version
-        ElseIf saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.VERSION_2_7_5_ Then
+        ElseIf saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             i32.Write(Me._CURRENT_VERSION) 'version
         Else
             Throw New VersionToWriteNotSupportedException(Me)
@@ -307,7 +307,7 @@ Public Class ProjectContext_CompareProductTable
         i32.Write(CInt(Me._displayedUnit))
 
         'write a bool so the child data can be read back
-        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.VERSION_2_7_5_ Then
+        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             ' The flag must come just before the child data, because ReadFromStream checks it to
             ' decide whether to call ReadFromChild.
             i32.Write(True)

@@ -15,6 +15,16 @@ Imports calmeZo.Utilities.Serialization.Binary
 Public Class ProjectContext_RingsetCostsItemsTable
     Inherits GenericSortableTableItem(Of ProjectRingsetCostsTableHeader.TableField)
 
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
     Private _displayedUnit As CostModelTableItemHelper.DisplayedUnitType
 
     Protected Overloads Overrides Function GetHeader() As String()
@@ -71,9 +81,9 @@ Public Class ProjectContext_RingsetCostsItemsTable
 
         ' Relative values are shown as they come, without unit conversion.
         If DisplayedUnits <> CostModelTableItemHelper.DisplayedUnitType.Relative Then
-            ' AndAlso binds tighter than OrElse, so the flag is StrandKm, or Project on a metric
+            ' AndAlso binds tighter than OrElse, so the flag is Metric, or Project on a metric
             ' project.
-            l = CostModelTableItemHelper.SetScenarioCostItemsUnits(l, DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.StrandKm OrElse DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.Project AndAlso Me._project.Metric)
+            l = CostModelTableItemHelper.SetScenarioCostItemsUnits(l, DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.Metric OrElse DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.Project AndAlso Me._project.Metric)
         End If
 
         For Each c As ScenarioCostItem In l
@@ -106,7 +116,7 @@ Public Class ProjectContext_RingsetCostsItemsTable
         Return vvvv.ToArray()
     End Function
 
-    Private _CURRENT_VERSION As Int32
+    Private Const _CURRENT_VERSION As Int32 = 2
 
     Public Overrides Sub LaunchEditor()
         Dim t As UITypeEditor = CType(TypeDescriptor.GetEditor(GetType(ObservableCollectionWithElementPropertyChanged(Of ProjectRingsetCostsTableHeader)), GetType(UITypeEditor)), UITypeEditor)
@@ -176,7 +186,7 @@ Public Class ProjectContext_RingsetCostsItemsTable
         Dim br As BinaryReader
         Dim version As Int32
 
-        Dim startVersion As Int32 = ReadParentFromStream(inputStream, GetType(GenericSortableTableItem(Of ProjectRingsetCostsTableHeader.TableField)))
+        Dim startVersion As Int32 = ReadParentFromStream(inputStream, GetType(ProjectRingsetCostsTableHeader))
 
         ' The older generic table block sits between the parent data and this class's data,
         ' matching the order in writeToStream.
@@ -199,10 +209,10 @@ Public Class ProjectContext_RingsetCostsItemsTable
         If GetCustomTableVersionBasedOnDesiredRelease(saveAsReleaseVersion) = 3 Then WriteOldGenericTableItem(outputStream, saveAsReleaseVersion)
 
         bw = New BinaryWriter(outputStream)
-        ' Delos files get version 1 with only the unit, so they carry no flag or child data.
-        If saveAsReleaseVersion = calmeZo.Aegis.Base.Version.Delos Then
+        ' Aegis_2021_2 files get version 1 with only the unit, so they carry no flag or child data.
+        If saveAsReleaseVersion = calmeZo.Aegis.Base.Version.Aegis_2021_2 Then
             bw.Write(1)
-        ElseIf saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Tarentum Then
+        ElseIf saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             bw.Write(_CURRENT_VERSION)
         Else
             Throw New VersionToWriteNotSupportedException(Me)
@@ -211,7 +221,7 @@ Public Class ProjectContext_RingsetCostsItemsTable
         bw.Write(CInt(_displayedUnit))
         ' This must stay in step with the version written above, because ReadFromStream expects
         ' the flag only from version 2 on.
-        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Tarentum Then
+        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             bw.Write(True)
             WriteFromChild(outputStream, saveAsReleaseVersion)
         End If

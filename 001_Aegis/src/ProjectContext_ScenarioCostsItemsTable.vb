@@ -10,7 +10,17 @@ Imports UUBase.Common.DataStructures
 Partial Public Class ProjectContext_ScenarioCostsItemsTable
     Inherits GenericSortableTableItem(Of ProjectScenarioCostsTableHeader.TableField)
 
-    Private _CURRENT_VERSION As Integer
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
+    Private Const _CURRENT_VERSION As Integer = 1
 
     Protected Overrides Function GetHeader() As String()
         Dim header As String() = Nothing
@@ -115,16 +125,16 @@ Partial Public Class ProjectContext_ScenarioCostsItemsTable
     End Property
 
     <Browsable(False)>
-    Public Overrides ReadOnly Property Context As OTB.Base.IReportItem.ItemContext
+    Public Overrides ReadOnly Property Context As IReportItem.ItemContext
         Get
-            Return OTB.Base.IReportItem.ItemContext.Project
+            Return IReportItem.ItemContext.Project
         End Get
     End Property
 
     Public Overrides Sub ReadFromStream(ByVal inputStream As System.IO.Stream)
         ' When the parent reports table layout 3, the table was stored in the old generic format:
         ' ReadOldGenericTableItem reads the rest and no version number is read here.
-        If ReadParentFromStream(inputStream, GetType(ProjectContext_ScenarioItemsTable)) = 3 Then
+        If ReadParentFromStream(inputStream, GetType(ProjectScenarioCostsTableHeader)) = 3 Then
             ReadOldGenericTableItem(inputStream)
             Exit Sub
         End If
@@ -144,9 +154,9 @@ Partial Public Class ProjectContext_ScenarioCostsItemsTable
         End If
         writer = New BinaryWriter(outputStream)
         WriteVersion(writer, saveAsReleaseVersion)
-        ' Releases from AEGIS_76 on get the child-data flag that ReadFromStream expects for
+        ' Releases from Aegis_2021_3 on get the child-data flag that ReadFromStream expects for
         ' version 1 and later.
-        If saveAsReleaseVersion >= OTB.Version.AEGIS_76 Then
+        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             writer.Write(True)
             WriteFromChild(outputStream, saveAsReleaseVersion)
         End If
@@ -154,10 +164,10 @@ Partial Public Class ProjectContext_ScenarioCostsItemsTable
     End Sub
 
     Private Sub WriteVersion(ByVal writer As BinaryWriter, ByVal saveAsReleaseVersion As OTB.Version)
-        ' AEGIS_71 files carry no version number for this table. Any other release older than
-        ' AEGIS_76 cannot be written and throws.
-        If saveAsReleaseVersion = OTB.Version.AEGIS_71 Then Exit Sub
-        If saveAsReleaseVersion < OTB.Version.AEGIS_76 Then
+        ' Aegis_2021_2 files carry no version number for this table. Any other release older than
+        ' Aegis_2021_3 cannot be written and throws.
+        If saveAsReleaseVersion = calmeZo.Aegis.Base.Version.Aegis_2021_2 Then Exit Sub
+        If saveAsReleaseVersion < calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             Throw New VersionToWriteNotSupportedException(Me)
         End If
         writer.Write(_CURRENT_VERSION)

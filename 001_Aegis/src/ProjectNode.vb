@@ -48,7 +48,9 @@ Public Class ProjectNode
     ''' one found is removed.
     ''' </summary>
     Private Sub handleReportsChanged(ByVal sender As Object, ByVal args As System.Collections.Specialized.NotifyCollectionChangedEventArgs)
-        If Not Names.DEVELOPMENT_MODE Then Exit Sub
+#If Not DEBUG Then
+        Exit Sub
+#End If
 
         If args.OldItems IsNot Nothing Then
             For Each removedReport As BinaryReport In args.OldItems
@@ -75,6 +77,9 @@ Public Class ProjectNode
 
     Public Sub New(p As Project)
         _Project = p
+        If p Is Nothing Then Return
+        If p.Header IsNot Nothing Then AddHandler p.Header.PropertyChanged, AddressOf handleProjectHeaderUpdated
+        AddHandler p.BinaryReports.CollectionChanged, AddressOf handleReportsChanged
     End Sub
 
     Public Overrides ReadOnly Property Text() As String
@@ -92,11 +97,6 @@ Public Class ProjectNode
     Public ReadOnly Property Actions() As IEnumerable(Of ISupportsActions.Action) Implements ISupportsActions.Actions
         Get
 
-            ' On a license server the project node offers no actions at all.
-            If Names.IS_LICENSE_SERVER Then
-                Return {}
-            End If
-
             ' Save is enabled only for a dirty, editable project. Metric and imperial get
             ' opposite values of _Project.Metric in the third argument, so exactly one is
             ' marked, and both stay enabled in read-only mode.
@@ -108,9 +108,9 @@ Public Class ProjectNode
                 New ISupportsActions.Action(REPORT_MANAGER_COMMAND, REPORT_MANAGER_COMMAND, False, My.Resources.report_open_16x16.GetMenuImage(IsEditable), IsEditable, False)
             })
 
-            ' The comparison command is appended last, and only when the app setting enables
-            ' it.
-            If AppSettings.Instance.IsComparisonFunctionalityEnabled Then
+            ' The comparison command is appended last, and only when the licence allows
+            ' comparisons.
+            If _Project.GlobalSettings?.License?.CurrentAnalyzerLicense?.Comparisons Then
                 actionList.Add(New ISupportsActions.Action(ADD_COMPARISON_COMMAND, ADD_COMPARISON_COMMAND, False, My.Resources.scales_new_16x16.GetMenuImage(IsEditable), IsEditable, False))
             End If
 

@@ -89,13 +89,13 @@ Public Class ProjectRingsetCostsTableHeader
                 retStr = costItem.CostModelRuleName
             Case TableField.CostObjectQuantity
                 Dim roundedVal = _roundingProvider.Round(costItem.Quantity)
-                Dim valString = roundedVal.ToString(StringConstants.ASCII_FORMAT_DECIMAL)
+                Dim valString = roundedVal.ToString(My.Resources.ASCII_FORMAT_DECIMAL)
                 ' The unit is appended only in Values mode. A quantity column then reads "<number>
                 ' <units>", while in any other mode it shows the bare rounded number.
                 retStr = If(_unitPostfix = PostfixOptions.Values, $"{valString} {costItem.CostModelRuleUnits}", valString)
             Case TableField.CostObjectUnitCost
                 Dim roundedVal = _roundingProvider.Round(costItem.CostModelRuleCost)
-                Dim valString = roundedVal.ToString(StringConstants.ASCII_FORMAT_NUMBER)
+                Dim valString = roundedVal.ToString(My.Resources.ASCII_FORMAT_NUMBER)
                 ' Unit cost and total take the currency symbol passed in by the caller, not one
                 ' stored on the cost item.
                 retStr = If(_unitPostfix = PostfixOptions.Values, $"{valString} {currency_symbol}", valString)
@@ -103,7 +103,7 @@ Public Class ProjectRingsetCostsTableHeader
                 retStr = costItem.CostModelRuleUnits
             Case TableField.CostObjectTotal
                 Dim roundedVal = _roundingProvider.Round(costItem.TotalCostOfItem)
-                Dim valString = roundedVal.ToString(StringConstants.ASCII_FORMAT_NUMBER)
+                Dim valString = roundedVal.ToString(My.Resources.ASCII_FORMAT_NUMBER)
                 retStr = If(_unitPostfix = PostfixOptions.Values, $"{valString} {currency_symbol}", valString)
             Case TableField.CostObjectGroup
                 retStr = costItem.CostModelRuleGroup

@@ -41,8 +41,8 @@ Public Class ReferenceLineCoordinateTableItem_DEPRECATED
 
         ' Relies on the conditions getError checks: a ring set, a reference line and points. A
         ' reference line that is not a PiecewiseLinearPath3 throws InvalidCastException here.
-        Dim coordinates As IList(Of Common.Math.Geometry.Point3) = CType(_ringSet.ReferenceLine, Common.Math.Geometry.PiecewiseLinearPath3).points
-        For Each coordinate As Common.Math.Geometry.Point3 In coordinates
+        Dim coordinates As IList(Of UUBase.Common.Math.Geometry.Point3) = CType(_ringSet.ReferenceLine, UUBase.Common.Math.Geometry.PiecewiseLinearPath3).points
+        For Each coordinate As UUBase.Common.Math.Geometry.Point3 In coordinates
             ' Each point needs its own array, or every row would alias the last one.
             ReDim row(_headers.Count - 1)
             For c As Integer = 0 To _headers.Count - 1
@@ -65,9 +65,9 @@ Public Class ReferenceLineCoordinateTableItem_DEPRECATED
                 Return My.Resources.UI_Strings.str_No_Ring_Set
             Case Else
                 ' OrElse stops before reading points when ReferenceLine is Nothing.
-                If _ringSet.ReferenceLine Is Nothing OrElse CType(_ringSet.ReferenceLine, Common.Math.Geometry.PiecewiseLinearPath3).points Is Nothing Then Return My.Resources.UI_Strings.str_No_Reference_Line
+                If _ringSet.ReferenceLine Is Nothing OrElse CType(_ringSet.ReferenceLine, UUBase.Common.Math.Geometry.PiecewiseLinearPath3).points Is Nothing Then Return My.Resources.UI_Strings.str_No_Reference_Line
                 ' An empty point list gets the same message as a missing line.
-                If CType(_ringSet.ReferenceLine, Common.Math.Geometry.PiecewiseLinearPath3).points.Count = 0 Then Return My.Resources.UI_Strings.str_No_Reference_Line
+                If CType(_ringSet.ReferenceLine, UUBase.Common.Math.Geometry.PiecewiseLinearPath3).points.Count = 0 Then Return My.Resources.UI_Strings.str_No_Reference_Line
         End Select
 
         ' Nothing means no error, so the rows can be built.

@@ -10,8 +10,8 @@ Partial Public Class ReflectionCalculatorView
                 _controller = New ReflectionController()
                 ' Handlers are attached only when the controller is created, so reading this
                 ' property again never subscribes twice.
-                AddHandler DirectCast(_controller, ReflectionController).CalculationsUpdated, AddressOf OnCalculationsUpdated
-                AddHandler DirectCast(_controller, ReflectionController).PropertyChanged, AddressOf OnPropertyChanged
+                AddHandler DirectCast(_controller, ReflectionController).CalculationsUpdated, AddressOf OnModelChanged
+                AddHandler DirectCast(_controller, ReflectionController).PropertyChanged, AddressOf Controller_PropertyChanged
             End If
 
             Return DirectCast(_controller, ReflectionController)
@@ -43,7 +43,7 @@ Partial Public Class ReflectionCalculatorView
 
         ' This is subscribed after Initialize, so selection changes raised while the list is
         ' filled do not reach OnExplosiveComboBoxChanged.
-        AddHandler cbo_explosive.SelectedIndexChanged, AddressOf OnExplosiveComboBoxChanged
+        AddHandler cbo_explosive.SelectedIndexChanged, AddressOf cbo_explosive_SelectedIndexChanged
 
         ' Rocks come from the same active repository and use the same display units as the
         ' explosives.
@@ -51,7 +51,7 @@ Partial Public Class ReflectionCalculatorView
 
         ' This follows the same order as the explosive combo, so the rock handler only sees
         ' changes made after loading.
-        AddHandler cbo_rock.SelectedIndexChanged, AddressOf OnRockComboBoxChanged
+        AddHandler cbo_rock.SelectedIndexChanged, AddressOf cbo_rock_SelectedIndexChanged
     End Sub
 
 End Class

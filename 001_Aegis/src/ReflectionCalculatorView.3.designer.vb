@@ -5,7 +5,7 @@ Partial Class ReflectionCalculatorView
     Friend WithEvents lbl_error_sts As DevComponents.DotNetBar.LabelX
     Friend WithEvents Label2 As DevComponents.DotNetBar.LabelX
     Friend WithEvents Label18 As DevComponents.DotNetBar.LabelX
-    Friend WithEvents dui_static_tensile_strength As Aegis.StaticTensileStrengthInput
+    Friend WithEvents dui_static_tensile_strength As CalteNor.DoubleUnitInput3
     Friend WithEvents lbl_heading_rock_parameters As DevComponents.DotNetBar.LabelX
     Friend WithEvents panel_other_explosive_parameters As DevComponents.DotNetBar.PanelEx
     Friend WithEvents Label10 As DevComponents.DotNetBar.LabelX

@@ -193,7 +193,7 @@ Partial Public Class ReflectionCalculatorView
     Private Sub UpdateHoleDiamGUI()
 
         lbl_error_hole_diameter.Visible = Not Controller.isHoleDiameterValid
-        dui_hole_diameter.DisplayState = If(Controller.isHoleDiameterValid, IDisplayErrorHighlight.State.NoError, IDisplayErrorHighlight.State.ErrorData)
+        dui_hole_diameter.DisplayState = If(Controller.isHoleDiameterValid, IDisplayErrorHighlight.State.Normal, IDisplayErrorHighlight.State.Errors)
 
         If Not Controller.isHoleDiameterValid Then
             ' The message embeds the explosive's critical diameter in the hole-diameter input's
@@ -208,13 +208,13 @@ Partial Public Class ReflectionCalculatorView
 
         lbl_sb_error.Visible = Not Controller.isSBRatioValid
 
-        dui_pattern_sb_ratio.DisplayState = If(Controller.isSBRatioValid, IDisplayErrorHighlight.State.NoError, IDisplayErrorHighlight.State.ErrorData)
+        dui_pattern_sb_ratio.DisplayState = If(Controller.isSBRatioValid, IDisplayErrorHighlight.State.Normal, IDisplayErrorHighlight.State.Errors)
 
     End Sub
     Private Sub UpdateCSBToTSBGUI()
 
         ' Normal error highlight
-        dui_csbtsb.DisplayState = If(Not Controller.isCSBToTSBRatioinvalid, IDisplayErrorHighlight.State.NoError, IDisplayErrorHighlight.State.ErrorData)
+        dui_csbtsb.DisplayState = If(Not Controller.isCSBToTSBRatioinvalid, IDisplayErrorHighlight.State.Normal, IDisplayErrorHighlight.State.Errors)
         lbl_csb_to_tsb_error.Visible = Not Controller.isCSBToTSBRatioValid
 
         ' Unlike the other error labels, this text is refreshed every time, even while the label
@@ -258,7 +258,7 @@ Partial Public Class ReflectionCalculatorView
 
         ' The controller owns the digit count; the view re-applies it and then rebuilds the chart
         ' title.
-        Me.ChangeNumberOfDecimals(Controller.NumDecimalDigits)
+        ControlExtensions.ChangeNumberOfDecimals(Me, Controller.NumDecimalDigits)
 
         UpdateReflectionUnitChargeControlText()
     End Sub
@@ -267,7 +267,7 @@ Partial Public Class ReflectionCalculatorView
 
         Controller.IncreaseDecimalDigits()
 
-        Me.ChangeNumberOfDecimals(Controller.NumDecimalDigits)
+        ControlExtensions.ChangeNumberOfDecimals(Me, Controller.NumDecimalDigits)
 
         UpdateReflectionUnitChargeControlText()
 
@@ -275,7 +275,7 @@ Partial Public Class ReflectionCalculatorView
 
 
     Private Sub btn_show_zeros_ShowTrailingZerosCheckedChanged(sender As Object, e As EventArgs) Handles btn_options.ShowTrailingZerosCheckedChanged
-        Me.ShowTrailingZeros(btn_options.ShowTrailingZeroesChecked)
+        ControlExtensions.ShowTrailingZeros(Me, btn_options.ShowTrailingZeroesChecked)
 
         UpdateReflectionUnitChargeControlText()
     End Sub
@@ -312,7 +312,7 @@ Partial Public Class ReflectionCalculatorView
 
         Units = btn_options.Units
 
-        Me.ShowUnitSelectors(btn_options.ShowUnitSelectors)
+        ControlExtensions.ShowUnitSelectors(Me, btn_options.ShowUnitSelectors)
 
         ' Mixed leaves the combos' unit setting as it is. Otherwise they use base units for
         ' Metric, or for Project when this view displays base units.

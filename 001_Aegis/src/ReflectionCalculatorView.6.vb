@@ -1,8 +1,6 @@
 Partial Public Class ReflectionCalculatorView
     Inherits ControlledControl
 
-    Public ReadOnly Property Controller As ReflectionController
-
     Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
 
         Select Case keyData

@@ -33,7 +33,7 @@ Partial Public Class ReflectionCalculatorView
     Private Sub ReflectLoaded(sender As Object, e As PropertyChangedEventArgs)
         ' Other property names are ignored, so only a Reflection change refreshes the UI.
         If e.PropertyName = "Reflection" Then
-            UpdateUIElements()
+            OnModelChanged(Me, EventArgs.Empty)
         End If
     End Sub
 
@@ -43,7 +43,7 @@ Partial Public Class ReflectionCalculatorView
     ''' </summary>
     Private Sub ChangeOfReflection(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
         If e.PropertyName = "Reflection" Then
-            UpdateUIElements()
+            OnModelChanged(Me, EventArgs.Empty)
         End If
     End Sub
 #End Region

@@ -12,7 +12,7 @@ Imports Lansaren.Api
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class ReflectionCalculatorView
-    Inherits calmeZo.Shared.ControlledControl
+    Inherits ControlledControl
 
     ''' <summary>
     ''' The DesignerGenerated attribute marks this class as maintained by the Windows Forms

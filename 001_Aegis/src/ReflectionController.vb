@@ -1102,7 +1102,7 @@ Public Class ReflectionController
     End Function
 
     Public Function isCSBToTSBRatioValid() As Boolean
-        If ExpectedStressAtFreeFace.isNan OrElse CurrentRock Is Nothing Then
+        If Double.IsNaN(ExpectedStressAtFreeFace) OrElse CurrentRock Is Nothing Then
             Return True
         Else
             ' Same range test as above, but NaN stress or no rock counts as valid here. Zero is

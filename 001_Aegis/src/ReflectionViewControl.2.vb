@@ -22,53 +22,53 @@ Partial Public Class ReflectionViewControl
         ' last name, such as "HoleDiameter", reaches the binding. With formatting on and
         ' OnPropertyChanged, a value is written back to the source on each property change, not on
         ' validation.
-        dui_hole_diameter.DataBindings.Add(New Binding(AegisResources.GEOMETRY_HOLE_DIAMETER, Controller.CurrentPatternController, NameOf(Controller.CurrentPatternController.HoleDiameter), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_hole_diameter.DataBindings.Add(New Binding(My.Resources.Value, Controller.CurrentPatternController, NameOf(Controller.CurrentPatternController.HoleDiameter), True, DataSourceUpdateMode.OnPropertyChanged))
 
         dui_pattern_spacing.DataBindings.Clear()
-        dui_pattern_spacing.DataBindings.Add(New Binding(AegisResources.GEOMETRY_SPACING, Controller.CurrentPatternController, NameOf(Controller.CurrentPatternController.Spacing), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_pattern_spacing.DataBindings.Add(New Binding(My.Resources.Value, Controller.CurrentPatternController, NameOf(Controller.CurrentPatternController.Spacing), True, DataSourceUpdateMode.OnPropertyChanged))
         dui_pattern_burden.DataBindings.Clear()
-        dui_pattern_burden.DataBindings.Add(New Binding(AegisResources.GEOMETRY_BURDEN, Controller.CurrentPatternController, NameOf(Controller.CurrentPatternController.Burden), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_pattern_burden.DataBindings.Add(New Binding(My.Resources.Value, Controller.CurrentPatternController, NameOf(Controller.CurrentPatternController.Burden), True, DataSourceUpdateMode.OnPropertyChanged))
         dui_pattern_sb_ratio.DataBindings.Clear()
-        dui_pattern_sb_ratio.DataBindings.Add(New Binding(AegisResources.GEOMETRY_SB_RATIO, Controller.CurrentPatternController, NameOf(Controller.CurrentPatternController.SpacingBurdenRatio), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_pattern_sb_ratio.DataBindings.Add(New Binding(My.Resources.Value, Controller.CurrentPatternController, NameOf(Controller.CurrentPatternController.SBRatio), True, DataSourceUpdateMode.OnPropertyChanged))
         txt_explosive_name.DataBindings.Clear()
-        txt_explosive_name.DataBindings.Add(New Binding(AegisResources.ExplosiveStrength, Controller.CurrentExplosiveProperties, NameOf(Controller.CurrentExplosiveProperties.ExplosiveName), True, DataSourceUpdateMode.OnPropertyChanged))
+        txt_explosive_name.DataBindings.Add(New Binding(My.Resources.Value, Controller.CurrentExplosiveProperties, NameOf(Controller.CurrentExplosiveProperties.Name), True, DataSourceUpdateMode.OnPropertyChanged))
         dui_charge_diameter.DataBindings.Clear()
-        dui_charge_diameter.DataBindings.Add(New Binding(AegisResources.ChargeDiameter, Controller, NameOf(Controller.ChargeDiameter), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_charge_diameter.DataBindings.Add(New Binding(My.Resources.Value, Controller, NameOf(Controller.CurrentChargeDiameter), True, DataSourceUpdateMode.OnPropertyChanged))
         dui_explosive_density.DataBindings.Clear()
-        dui_explosive_density.DataBindings.Add(New Binding(AegisResources.ExplosiveDensity, Controller.CurrentExplosiveProperties, NameOf(Controller.CurrentExplosiveProperties.ExplosiveDensity), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_explosive_density.DataBindings.Add(New Binding(My.Resources.Value, Controller.CurrentExplosiveProperties, NameOf(Controller.CurrentExplosiveProperties.ChargeDensity), True, DataSourceUpdateMode.OnPropertyChanged))
         dui_detonation_velocity.DataBindings.Clear()
-        dui_detonation_velocity.DataBindings.Add(New Binding(AegisResources.DetonationVelocity, Controller.CurrentExplosiveProperties, NameOf(Controller.CurrentExplosiveProperties.DetonationVelocity), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_detonation_velocity.DataBindings.Add(New Binding(My.Resources.Value, Controller.CurrentExplosiveProperties, NameOf(Controller.CurrentExplosiveProperties.VODatChargeDiameter), True, DataSourceUpdateMode.OnPropertyChanged))
         dui_ideal_vod.DataBindings.Clear()
-        dui_ideal_vod.DataBindings.Add(New Binding(AegisResources.IdealVelocityOfDetonation, Controller.CurrentExplosiveProperties, NameOf(Controller.CurrentExplosiveProperties.IdealVelocityOfDetonation), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_ideal_vod.DataBindings.Add(New Binding(My.Resources.Value, Controller.CurrentExplosiveProperties, NameOf(Controller.CurrentExplosiveProperties.IdealDetonationVelocity), True, DataSourceUpdateMode.OnPropertyChanged))
         dui_thermo_chemical_energy.DataBindings.Clear()
-        dui_thermo_chemical_energy.DataBindings.Add(New Binding(AegisResources.ENERGY, Controller.CurrentExplosiveProperties, NameOf(Controller.CurrentExplosiveProperties.Energy), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_thermo_chemical_energy.DataBindings.Add(New Binding(My.Resources.Value, Controller.CurrentExplosiveProperties, NameOf(Controller.CurrentExplosiveProperties.ThermoChemicalEnergy), True, DataSourceUpdateMode.OnPropertyChanged))
         dui_mid_range_diameter.DataBindings.Clear()
         ' Unlike the other bindings, formatting is turned off here, so the binding applies no
         ' format provider or null-value handling. The source member is CriticalDiameter.
-        dui_mid_range_diameter.DataBindings.Add(New Binding(AegisResources.MidRangeDiameter, Controller.CurrentExplosiveProperties, NameOf(Controller.CurrentExplosiveProperties.CriticalDiameter), False, DataSourceUpdateMode.OnPropertyChanged))
+        dui_mid_range_diameter.DataBindings.Add(New Binding(My.Resources.Value, Controller.CurrentExplosiveProperties, NameOf(Controller.CurrentExplosiveProperties.ReactionRateDiameter), False, DataSourceUpdateMode.OnPropertyChanged))
 
 
         txt_rock_name.DataBindings.Clear()
-        txt_rock_name.DataBindings.Add(New Binding(AegisResources.RockStrength, Controller.SelectedRockProperties, NameOf(Controller.SelectedRockProperties.Name), True, DataSourceUpdateMode.OnPropertyChanged))
+        txt_rock_name.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, NameOf(Controller.SelectedRockProperties.Name), True, DataSourceUpdateMode.OnPropertyChanged))
         dui_static_tensile_strength.DataBindings.Clear()
-        dui_static_tensile_strength.DataBindings.Add(New Binding(AegisResources.StaticTensileStrength, Controller.SelectedRockProperties, NameOf(Controller.SelectedRockProperties.StaticTensileStrength), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_static_tensile_strength.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, NameOf(Controller.SelectedRockProperties.StaticTensileStrength), True, DataSourceUpdateMode.OnPropertyChanged))
         ' This is a second control showing StaticTensileStrength. It needs its own Binding,
         ' because one Binding object belongs to one control. Both controls write to the same
         ' property, so an edit in either one updates the other.
         dui_static_tensile_strength2.DataBindings.Clear()
-        dui_static_tensile_strength2.DataBindings.Add(New Binding(AegisResources.StaticTensileStrength, Controller.SelectedRockProperties, NameOf(Controller.SelectedRockProperties.StaticTensileStrength), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_static_tensile_strength2.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, NameOf(Controller.SelectedRockProperties.StaticTensileStrength), True, DataSourceUpdateMode.OnPropertyChanged))
         dui_static_compressive_strength.DataBindings.Clear()
-        dui_static_compressive_strength.DataBindings.Add(New Binding(AegisResources.GSMStaticCompressiveStrength, Controller.SelectedRockProperties, NameOf(Controller.SelectedRockProperties.UniaxialCompressiveStrength), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_static_compressive_strength.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, NameOf(Controller.SelectedRockProperties.StaticCompressiveStrength), True, DataSourceUpdateMode.OnPropertyChanged))
 
-        ' This one is bound to MSTsDCS, not UniaxialCompressiveStrength.
+        ' The second compressive strength field shows the same value.
         dui_static_compressive_strength2.DataBindings.Clear()
-        dui_static_compressive_strength2.DataBindings.Add(New Binding(AegisResources.MSTSDCS, Controller.SelectedRockProperties, NameOf(Controller.SelectedRockProperties.MSTsDCS), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_static_compressive_strength2.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, NameOf(Controller.SelectedRockProperties.StaticCompressiveStrength), True, DataSourceUpdateMode.OnPropertyChanged))
         dui_pwave.DataBindings.Clear()
-        dui_pwave.DataBindings.Add(New Binding(AegisResources.PWAVE, Controller.SelectedRockProperties, NameOf(Controller.SelectedRockProperties.Pwave), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_pwave.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, NameOf(Controller.SelectedRockProperties.PWaveVelocity), True, DataSourceUpdateMode.OnPropertyChanged))
         dui_swave.DataBindings.Clear()
-        dui_swave.DataBindings.Add(New Binding(AegisResources.SWAVE, Controller.SelectedRockProperties, NameOf(Controller.SelectedRockProperties.Swave), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_swave.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, NameOf(Controller.SelectedRockProperties.SWaveVelocity), True, DataSourceUpdateMode.OnPropertyChanged))
         dui_crack_velocity.DataBindings.Clear()
-        dui_crack_velocity.DataBindings.Add(New Binding(AegisResources.CRACK_VELOCITY, Controller.SelectedRockProperties, NameOf(Controller.SelectedRockProperties.PPVcrack), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_crack_velocity.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, NameOf(Controller.SelectedRockProperties.CrackVelocity), True, DataSourceUpdateMode.OnPropertyChanged))
 
         dui_rock_density.DataBindings.Clear()
         dui_rock_density.DataBindings.Add(New Binding("", Controller.SelectedRockProperties, "", True, DataSourceUpdateMode.OnPropertyChanged))
@@ -118,9 +118,7 @@ Partial Public Class ReflectionViewControl
         dui_reflection_distance.DataBindings.Clear()
         dui_reflection_distance.DataBindings.Add(New Binding("", Controller, "", True, DataSourceUpdateMode.OnPropertyChanged))
         dui_distance_to_borehole.DataBindings.Clear()
-        ' PPvDistanceFromCharge lives on the controller itself, not on the rock or explosive
-        ' objects.
-        dui_distance_to_borehole.DataBindings.Add(New Binding(AegisResources.MinPPVDistance, Controller, NameOf(Controller.PPvDistanceFromCharge), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_distance_to_borehole.DataBindings.Add(New Binding(My.Resources.Value, Controller, NameOf(Controller.DistanceToBorehole), True, DataSourceUpdateMode.OnPropertyChanged))
 
         dui_hyperbolic_area.DataBindings.Clear()
         dui_hyperbolic_area.DataBindings.Add(New Binding("", Controller, "", True, DataSourceUpdateMode.OnPropertyChanged))
@@ -139,9 +137,9 @@ Partial Public Class ReflectionViewControl
         dui_breakout_angle.DataBindings.Clear()
         dui_breakout_angle.DataBindings.Add(New Binding("", Controller, "", True, DataSourceUpdateMode.OnPropertyChanged))
         dui_radial_break.DataBindings.Clear()
-        ' BlastQUForSDChart also drives the unit display. OnModelPropertyChanged calls
+        ' BlastRadius also drives the unit display. OnModelPropertyChanged calls
         ' RefreshUnitDisplay when this property changes.
-        dui_radial_break.DataBindings.Add(New Binding("", Controller, NameOf(Controller.BlastQUForSDChart), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_radial_break.DataBindings.Add(New Binding("", Controller, NameOf(Controller.BlastRadius), True, DataSourceUpdateMode.OnPropertyChanged))
 
         dui_boreholewall_sd.DataBindings.Clear()
         dui_boreholewall_sd.DataBindings.Add(New Binding("", Controller, "", True, DataSourceUpdateMode.OnPropertyChanged))
@@ -158,9 +156,9 @@ Partial Public Class ReflectionViewControl
         dui_intercept_dts.DataBindings.Clear()
         dui_intercept_dts.DataBindings.Add(New Binding("", Controller, "", True, DataSourceUpdateMode.OnPropertyChanged))
         dui_intercept_scs.DataBindings.Clear()
-        dui_intercept_scs.DataBindings.Add(New Binding(AegisResources.RM_InterceptSCS, Controller, NameOf(Controller.InterceptSCS), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_intercept_scs.DataBindings.Add(New Binding(My.Resources.Value, Controller, NameOf(Controller.InterceptAtSCS), True, DataSourceUpdateMode.OnPropertyChanged))
         dui_intercept_dcs.DataBindings.Clear()
-        dui_intercept_dcs.DataBindings.Add(New Binding(AegisResources.RM_INTERCEPTDCS, Controller, NameOf(Controller.InterceptDCS), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_intercept_dcs.DataBindings.Add(New Binding(My.Resources.Value, Controller, NameOf(Controller.InterceptAtDCS), True, DataSourceUpdateMode.OnPropertyChanged))
 
         dui_intersect_free_face_sts.DataBindings.Clear()
         dui_intersect_free_face_sts.DataBindings.Add(New Binding("", Controller, "", True, DataSourceUpdateMode.OnPropertyChanged))
@@ -235,7 +233,7 @@ Partial Public Class ReflectionViewControl
                 End If
 
             'Unit change implemented based on units.
-            Case NameOf(Controller.BlastQUForSDChart)
+            Case NameOf(Controller.BlastRadius)
                 ' The arguments are ignored by UnitsChanged, so Nothing is enough here.
                 UnitsChanged(Nothing, Nothing)
 

@@ -43,7 +43,7 @@ Partial Public Class ReflectionViewControl
   Private Sub update_csb_to_tsb_error()
     ' The highlight, the label's visibility and its message all come from the same controller
     ' check, so they cannot disagree.
-    dui_csbtsb.DisplayState = If(Controller.isCSBToTSBRatioValid, CalteNor.IDisplayErrorHighlight.State.Normal, CalteNor.IDisplayErrorHighlight.State.Highlighted)
+    dui_csbtsb.DisplayState = If(Controller.isCSBToTSBRatioValid, CalteNor.IDisplayErrorHighlight.State.Normal, CalteNor.IDisplayErrorHighlight.State.Errors)
     lbl_csb_to_tsb_error.Visible = Not Controller.isCSBToTSBRatioValid
     lbl_csb_to_tsb_error.Text = Controller.GetCSBToTSBRatioErrorMessage
   End Sub
@@ -125,23 +125,23 @@ Partial Public Class ReflectionViewControl
 
   Private Sub btn_decrease_digits_Click(sender As Object, e As EventArgs) Handles btn_decrease_digits.Click
     Controller.DecreaseDecimalDigits()
-    Me.ChangeNumberOfDecimals(Controller.NumDecimalDigits)
+    ControlExtensions.ChangeNumberOfDecimals(Me, Controller.NumDecimalDigits)
     update_units()
   End Sub
   Private Sub btn_increase_digits_Click(sender As Object, e As EventArgs) Handles btn_increase_digits.Click
     Controller.IncreaseDecimalDigits()
-    Me.ChangeNumberOfDecimals(Controller.NumDecimalDigits)
+    ControlExtensions.ChangeNumberOfDecimals(Me, Controller.NumDecimalDigits)
     update_units()
   End Sub
   Private Sub update_content(ea As EventArgs)
     Units = btn_options.Units
     DoubleLogChartControl1.DisplayBaseUnits = btn_options.MetricChecked
     update_units()
-    Me.ShowUnitSelectors(btn_options.ShowUnitSelectors)
+    ControlExtensions.ShowUnitSelectors(Me, btn_options.ShowUnitSelectors)
   End Sub
 
   Private Sub btn_options_UserInterfaceOptionsChanged(sender As Object, e As EventArgs)
-    Me.ShowTrailingZeros(btn_options.ShowTrailingZeroesChecked)
+    ControlExtensions.ShowTrailingZeros(Me, btn_options.ShowTrailingZeroesChecked)
     update_units()
   End Sub
 

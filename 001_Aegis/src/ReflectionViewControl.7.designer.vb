@@ -1,4 +1,4 @@
 Partial Class ReflectionViewControl
-    Inherits calmeZo.Aegis.UI.ControlledControl
+    Inherits ControlledControl
 
 End Class

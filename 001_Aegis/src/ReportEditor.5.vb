@@ -15,6 +15,45 @@ Partial Public Class ReportEditor
     Dim wait_image_gallery As GalleryBuilder2(Of GalleryImageItem)
     Dim ribbon_color_scheme As Theme.SupportedStyle
 
+    ' The report as it was last saved, its saved (binary) form, and whether it changed since.
+    Private m_old_report As Report
+    Private m_breport As BinaryReport
+    Private m_report_changed As Boolean
+    ' The one of these that keeps the report's saved form (by the report's type); with none, the
+    ' active project keeps it (SaveReportAsProject).
+    Private m_ringset_binary As UIInterfaces.IBinaryReportsCollection
+    Private m_scenario_binary As UIInterfaces.IBinaryReportsCollection
+    Private m_Project_binary As UIInterfaces.IBinaryReportsCollection
+
+    ''' <summary>
+    ''' Opens the editor on a report of the scenario, ring set or blast given (the project's when
+    ''' they are Nothing); binaryReport is its saved form in their report list (Nothing for a new
+    ''' report or a template).
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, scenario As Scenario, ringSet As RingSet, blast As Blast, report As Report, binaryReport As BinaryReport)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _report = report
+        m_old_report = report
+        m_breport = binaryReport
+        mScenario = scenario
+        mRingSet = ringSet
+        mBlast = blast
+        If report IsNot Nothing Then
+            Select Case report.Type
+                Case Report.ReportType.RingSetReport
+                    m_ringset_binary = ringSet
+                Case Report.ReportType.ScenarioReport
+                    m_scenario_binary = scenario
+                Case Report.ReportType.ProjectReport
+                    m_Project_binary = globalSettings?.ActiveProject
+            End Select
+        End If
+        AddHandler Load, AddressOf ReportEditor_Load
+        AddHandler FormClosing, AddressOf ReportEditor_Closing
+        AddHandler FormClosed, AddressOf Form1_FormClosed
+    End Sub
+
     Private Sub ReportEditor_Load(sender As Object, e As EventArgs)
         ' A report with no pages closes the editor before any bindings, printer or handlers are
         ' set up.
@@ -97,7 +136,7 @@ Partial Public Class ReportEditor
         AddHandler report_editor.SelectionChanged, AddressOf ReportEditorSelectionChanged
         AddHandler report_editor.SelectedItemsCollection.ElementPropertyChanged, AddressOf HandlePlanElementChanged
 
-        wait_image_gallery = New GalleryBuilder2(Of GalleryImageItem)(_global.ReportImageGallery, My.Resources.UI_Strings.str_Gallery_Item, My.Resources.UI_Strings.str_calmeZo_Aegis_Gallery_Item, False) With {.HeaderText = My.Resources.UI_Strings.str_Gallery_Images, .RemoveIcon = GlobalResources.Icons.picture_delete_16x16}
+        wait_image_gallery = New GalleryBuilder2(Of GalleryImageItem)(_global.ReportImageGallery, My.Resources.UI_Strings.str_Gallery_Item, My.Resources.UI_Strings.str_calmeZo_Aegis_Gallery_Item, False) With {.HeaderText = My.Resources.UI_Strings.str_Gallery_Images, .RemoveIcon = My.Resources.picture_delete_16x16}
         wait_image_gallery.AttachToButtonSpecial(btn_items_gallery, rc_report_items.Font)
         AddHandler wait_image_gallery.ItemSelected, AddressOf HandleImageSelection
         ' This handler is attached only after the checkbox has been set from the report, so that
@@ -250,11 +289,11 @@ Partial Public Class ReportEditor
     Private Sub ZoomPageIn(sender As Object, e As EventArgs) Handles ClientPanel1.ZoomIn
         ' The zoom is clamped to the slider's range. For example, with Maximum 200, Value 195 and
         ' Step 10, it stops at 200.
-        slider_page_zoom.Value = Math.Min(slider_page_zoom.Maximum, slider_page_zoom.Value + slider_page_zoom.Step)
+        slider_page_zoom.Value = System.Math.Min(slider_page_zoom.Maximum, slider_page_zoom.Value + slider_page_zoom.Step)
     End Sub
 
     Private Sub ZoomPageOut(sender As Object, e As EventArgs) Handles ClientPanel1.ZoomOut
-        slider_page_zoom.Value = Math.Max(slider_page_zoom.Minimum, slider_page_zoom.Value - slider_page_zoom.Step)
+        slider_page_zoom.Value = System.Math.Max(slider_page_zoom.Minimum, slider_page_zoom.Value - slider_page_zoom.Step)
     End Sub
 
     Private Sub item_line_Click(sender As Object, e As EventArgs) Handles mi_item_line.Click

@@ -16,8 +16,6 @@ Partial Public Class ReportEditor
 
 #Region "Private member data"
 
-    Private reportDocument As ReportPrintDocument
-    Private mPageEditor As ReportPageEditor
     Private mRingSet As RingSet
     Private mBlast As Blast
     Private mScenario As Scenario
@@ -40,7 +38,7 @@ Partial Public Class ReportEditor
         Dim paperList As List(Of PaperSize) = New List(Of PaperSize)
 
         ' PaperSizes is copied into a List so it can be sorted.
-        For Each currentPageSettings As PaperSize In Me.reportDocument.DefaultPageSettings.PrinterSettings.PaperSizes
+        For Each currentPageSettings As PaperSize In Me.printer.DefaultPageSettings.PrinterSettings.PaperSizes
             paperList.Add(currentPageSettings)
         Next
 
@@ -66,7 +64,7 @@ Partial Public Class ReportEditor
                 ' The match is by width and height only. When several sizes share the same
                 ' dimensions, the last one in sorted order stays selected. When none match, the
                 ' combo box is left with no selection.
-                If (Me.reportDocument.PaperSize.Height = largeItem.Height AndAlso Me.reportDocument.PaperSize.Width = largeItem.Width) Then
+                If (Me.printer.PaperSize.Height = largeItem.Height AndAlso Me.printer.PaperSize.Width = largeItem.Width) Then
                     Me.cbo_print_select_paper.SelectedItem = paperItem
                 End If
 
@@ -90,21 +88,21 @@ Partial Public Class ReportEditor
                 ' IndexOf returns -1 when the page is not in the report. Both branches then land
                 ' on page 0: Max(0, -2) = 0 and -1 + 1 = 0. At either end the index is clamped, so
                 ' Page Up on page 0 stays on page 0.
-                Dim previousPageIndex = Me.reportDocument.Report.IndexOf(Me.mPageEditor.Page)
+                Dim previousPageIndex = Me.printer.Report.IndexOf(Me.report_editor.Page)
                 ' Get the page index of the previous page
-                Me.ReportPageBrowser1.SelectedPage = Me.reportDocument.Report(Math.Max(0, previousPageIndex - 1))
+                Me.ReportPageBrowser1.SelectedPage = Me.printer.Report(Math.Max(0, previousPageIndex - 1))
                 returnValue = True
 
             Case Keys.Next
-                Dim currentPageIndex = Me.reportDocument.Report.IndexOf(Me.mPageEditor.Page)
+                Dim currentPageIndex = Me.printer.Report.IndexOf(Me.report_editor.Page)
                 ' Get the page index of the next page
-                Me.ReportPageBrowser1.SelectedPage = Me.reportDocument.Report(Math.Min(Me.reportDocument.Report.Count - 1, currentPageIndex + 1))
+                Me.ReportPageBrowser1.SelectedPage = Me.printer.Report(Math.Min(Me.printer.Report.Count - 1, currentPageIndex + 1))
                 returnValue = True
 
             ' ProcessCmdKey runs before the focused control sees the key. Ctrl+A therefore selects
             ' all report items even while another control has focus.
             Case (Keys.Control Or Keys.A)
-                Me.mPageEditor.SelectAllItems()
+                Me.report_editor.SelectAllItems()
                 returnValue = True
 
             Case Else
@@ -130,8 +128,8 @@ Partial Public Class ReportEditor
                 ' Only the top-left Location is tested. An item whose origin lies on the page but
                 ' extends past its edge counts as visible. Items that are not
                 ' IRectangularReportItem are never counted.
-                If rectangularItem.Location.X < 0 OrElse rectangularItem.Location.X > Me.mPageEditor.Width OrElse
-               rectangularItem.Location.Y < 0 OrElse rectangularItem.Location.Y > Me.mPageEditor.Height Then
+                If rectangularItem.Location.X < 0 OrElse rectangularItem.Location.X > Me.report_editor.Width OrElse
+               rectangularItem.Location.Y < 0 OrElse rectangularItem.Location.Y > Me.report_editor.Height Then
                     invisibleCount += 1
                 End If
             End If
@@ -169,8 +167,8 @@ Partial Public Class ReportEditor
 
         ' Items are added to the page before they are selected, so the selection refers to items
         ' already on the page.
-        Me.mPageEditor.Page.AddRange(items)
-        Me.mPageEditor.SelectItems(items)
+        Me.report_editor.Page.AddRange(items)
+        Me.report_editor.SelectItems(items)
     End Sub
 
     Private Sub btn_report_image_gallery_add_Click(sender As Object, e As EventArgs)
@@ -198,17 +196,17 @@ Partial Public Class ReportEditor
                         Continue Do
 
                     Else
-                        Dim selectedReportItems = Me.mPageEditor.getSelectedItemsWithCorrectZOrder().Clone()
+                        Dim selectedReportItems = Me.report_editor.getSelectedItemsWithCorrectZOrder().Clone()
                         ' This page is never stored. It gives the cloned items the source page's
                         ' index and context so that Measure can run on them before they go into
                         ' the gallery.
                         Dim singleReportPage = New ReportPage()
                         singleReportPage.AddRange(selectedReportItems)
-                        singleReportPage.Index = Me.mPageEditor.Page.Index
-                        singleReportPage.Project = Me.mPageEditor.Page.Project
-                        singleReportPage.Scenario = Me.mPageEditor.Page.Scenario
-                        singleReportPage.Blast = Me.mPageEditor.Page.Blast
-                        singleReportPage.RingSet = Me.mPageEditor.Page.RingSet
+                        singleReportPage.Index = Me.report_editor.Page.Index
+                        singleReportPage.Project = Me.report_editor.Page.Project
+                        singleReportPage.Scenario = Me.report_editor.Page.Scenario
+                        singleReportPage.Blast = Me.report_editor.Page.Blast
+                        singleReportPage.RingSet = Me.report_editor.Page.RingSet
                         Using g = Me.CreateGraphics()
                             singleReportPage.Measure(g)
 
@@ -301,6 +299,14 @@ Partial Public Class ReportEditor
         End With
     End Sub
 
+    ''' <summary>
+    ''' A tooltip of the editor's buttons: a header (the command and its shortcut) over its
+    ''' description, in the tooltips' default colour.
+    ''' </summary>
+    Private Function CreateSuperTooltipInfo(header As String, body As String) As DevComponents.DotNetBar.SuperTooltipInfo
+        Return New DevComponents.DotNetBar.SuperTooltipInfo(header, String.Empty, body, Nothing, Nothing, DevComponents.DotNetBar.eTooltipColor.Gray)
+    End Function
+
 #End Region
 
 #Region "Methods"
@@ -312,41 +318,41 @@ Partial Public Class ReportEditor
     Private Sub InitializeReportPageEditor()
 
         ' Save As is offered only when the report is a template.
-        Me.btn_save_as.Visible = Me.reportDocument.Report.Template
+        Me.btn_save_as.Visible = Me.printer.Report.Template
 
         ' The context is assigned while SuspendMeasurement is True. Keep further context
         ' assignments inside this bracket.
-        Me.reportDocument.SuspendMeasurement = True
-        Me.reportDocument.Project = _global.ActiveProject
-        Me.reportDocument.Scenario = Me.mScenario
-        Me.reportDocument.RingSet = Me.mRingSet
-        Me.reportDocument.Blast = Me.mBlast
+        Me.printer.SuspendMeasurement = True
+        Me.printer.Project = _global.ActiveProject
+        Me.printer.Scenario = Me.mScenario
+        Me.printer.RingSet = Me.mRingSet
+        Me.printer.Blast = Me.mBlast
 
-        Me.reportDocument.SuspendMeasurement = False
+        Me.printer.SuspendMeasurement = False
         ' When the editor is rebuilt, the previous editor control is removed from the panel before
         ' the new one is added.
-        If Me.mPageEditor IsNot Nothing Then
-            Me.ClientPanel1.Controls.Remove(Me.mPageEditor)
+        If Me.report_editor IsNot Nothing Then
+            Me.ClientPanel1.Controls.Remove(Me.report_editor)
         End If
 
-        Me.mPageEditor = New ReportPageEditor(Me.reportDocument, Me._global, Me.ContextMenuBar1)
-        Me.ReportPageBrowser1.Document = Me.reportDocument
-        Me.ClientPanel1.Controls.Add(Me.mPageEditor)
+        Me.report_editor = New ReportPageEditor(Me.printer, Me._global, Me.ContextMenuBar1)
+        Me.ReportPageBrowser1.Document = Me.printer
+        Me.ClientPanel1.Controls.Add(Me.report_editor)
         ' Only the first page is watched here. Changes to other pages do not reach
         ' Page_CollectionChanged or Page_PropertyChanged. The report must hold at least one page,
         ' and that page must be an ObservableCollection(Of IReportItem), or the CType throws.
-        AddHandler CType(Me.reportDocument.Report(0), ObservableCollection(Of IReportItem)).CollectionChanged, AddressOf Page_CollectionChanged
-        AddHandler Me.reportDocument.Report(0).PropertyChanged, AddressOf Page_PropertyChanged
+        AddHandler CType(Me.printer.Report(0), ObservableCollection(Of IReportItem)).CollectionChanged, AddressOf Page_CollectionChanged
+        AddHandler Me.printer.Report(0).PropertyChanged, AddressOf Page_PropertyChanged
         AddHandler ReportPageBrowser1.PropertyChanged, AddressOf ReportPageBrowser_PropertyChanged
-        Me.mPageEditor.DisplayScale = 1
-        Me.mPageEditor.Location = New Point(10, 10)
-        AddHandler Me.reportDocument.PropertyChanged, AddressOf ReportPrintDocument_PropertyChanged
-        AddHandler Me.mPageEditor.PropertyChanged, AddressOf OnPageEditorPropertyChanged
-        AddHandler Me.mPageEditor.Resize, AddressOf pageEditor_Resize
+        Me.report_editor.DisplayScale = 1
+        Me.report_editor.Location = New Point(10, 10)
+        AddHandler Me.printer.PropertyChanged, AddressOf ReportPrintDocument_PropertyChanged
+        AddHandler Me.report_editor.PropertyChanged, AddressOf OnPageEditorPropertyChanged
+        AddHandler Me.report_editor.Resize, AddressOf pageEditor_Resize
         ' This runs before the report-level handlers below are attached.
         UpdateEditorState()
-        AddHandler CType(Me.reportDocument.Report, ObservableCollection(Of ReportPage)).CollectionChanged, AddressOf Report_CollectionChanged
-        AddHandler Me.reportDocument.Report.PropertyChanged, AddressOf Report_PropertyChanged
+        AddHandler CType(Me.printer.Report, ObservableCollection(Of ReportPage)).CollectionChanged, AddressOf Report_CollectionChanged
+        AddHandler Me.printer.Report.PropertyChanged, AddressOf Report_PropertyChanged
     End Sub
 
     ''' <summary>
@@ -362,9 +368,9 @@ Partial Public Class ReportEditor
         ' afterwards, so each selected item carries exactly one ReportItem_PropertyChanged
         ' handler. Reordering these steps would leave handlers on deselected items or attach
         ' duplicates.
-        GetLogger().Debug("De-registering property change events...")
-        GetLogger().Debug("Property grid is null: {0}", Me.PropertyGrid1 Is Nothing)
-        GetLogger().Debug("Page editor property changed: {0}", e.PropertyName)
+        Log.Debug("De-registering property change events...")
+        Log.Debug("Property grid is null: {0}", Me.PropertyGrid1 Is Nothing)
+        Log.Debug("Page editor property changed: {0}", e.PropertyName)
 
         ' de-register from property changes of the old selected report item(s)
         If Me.PropertyGrid1?.SelectedObjects IsNot Nothing Then
@@ -374,16 +380,16 @@ Partial Public Class ReportEditor
 
                 If reportItem IsNot Nothing Then
                     RemoveHandler reportItem.PropertyChanged, AddressOf ReportItem_PropertyChanged
-                    GetLogger().Debug("De-registration for property change events: {0}", reportItem.ToString)
+                    Log.Debug("De-registration for property change events: {0}", reportItem.ToString)
                 Else
-                    GetLogger().Debug("Property change events: no items")
+                    Log.Debug("Property change events: no items")
                 End If
             Next
         Else
-            GetLogger().Debug("Property change events: null")
+            Log.Debug("Property change events: null")
         End If
 
-        hasSelection = Me.mPageEditor.SelectedItems.Count() <> 0
+        hasSelection = Me.report_editor.SelectedItems.Count() <> 0
 
         Me.btn_items_arrange.Enabled = hasSelection
 
@@ -392,9 +398,9 @@ Partial Public Class ReportEditor
         Me.btn_clipboard_copy.Enabled = hasSelection
 
         If Me.PropertyGrid1 IsNot Nothing Then
-            If Me.mPageEditor?.SelectedItems IsNot Nothing Then
+            If Me.report_editor?.SelectedItems IsNot Nothing Then
                 ' Nothing entries are filtered out before they reach the grid.
-                Me.PropertyGrid1.SelectedObjects = Me.mPageEditor.SelectedItems.Where(Function(item) item IsNot Nothing).ToArray()
+                Me.PropertyGrid1.SelectedObjects = Me.report_editor.SelectedItems.Where(Function(item) item IsNot Nothing).ToArray()
             End If
         End If
 
@@ -407,18 +413,18 @@ Partial Public Class ReportEditor
                 Dim reportItem = TryCast(newItem, IReportItem)
                 If reportItem IsNot Nothing Then
                     AddHandler reportItem.PropertyChanged, AddressOf ReportItem_PropertyChanged
-                    GetLogger().Debug("Registration for property change events: {0}", reportItem.ToString)
+                    Log.Debug("Registration for property change events: {0}", reportItem.ToString)
                 Else
-                    GetLogger().Debug("Property change events: no items")
+                    Log.Debug("Property change events: no items")
                 End If
             Next
         Else
-            GetLogger().Debug("Property change events: null")
+            Log.Debug("Property change events: null")
 
         End If
 
         UpdateEditorState()
-        GetLogger().Debug("Property change events updated")
+        Log.Debug("Property change events updated")
 
     End Sub
 

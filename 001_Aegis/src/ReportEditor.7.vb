@@ -16,7 +16,7 @@ Partial Public Class ReportEditor
         ' Everything is first shown and enabled, then each context branch hides or disables what
         ' does not apply. Keep this order, or branches that only hide or only disable would leave
         ' stale state behind.
-        If m_RingSetReportPage.Report.Template Then
+        If printer.Report.Template Then
 
             Me.btn_preivous_page.Visible = True
             Me.btn_next_page.Visible = True
@@ -27,19 +27,19 @@ Partial Public Class ReportEditor
             Me.btn_items_slot.Enabled = True
             ' TemplateIndex is zero-based, so Previous is disabled on the first entry and Next on
             ' the last, for example index 4 of 5.
-            Me.btn_preivous_page.Enabled = m_RingSetReportPage.TemplateIndex <> 0
+            Me.btn_preivous_page.Enabled = printer.TemplateIndex <> 0
 
-            Select Case m_RingSetReportPage.Report.Type
+            Select Case printer.Report.Type
 
                 Case Report.ReportType.ProjectReport
-                    If m_ActiveReportPageEditor.Page.Context = IReportItem.ItemContext.Scenario Then
+                    If report_editor.Page.Context = IReportItem.ItemContext.Scenario Then
 
-                        Me.btn_next_page.Enabled = m_RingSetReportPage.TemplateIndex <> _global.ActiveProject.Scenarios.Count - 1
+                        Me.btn_next_page.Enabled = printer.TemplateIndex <> _global.ActiveProject.Scenarios.Count - 1
 
                         ' The label shows the one-based position, so TemplateIndex 2 with 5
                         ' scenarios passes "3" and "5".
                         Me.lbl_ring_browser_index.Text = String.Format(My.Resources.UI_Strings.str_Scenario1,
-                                                                        (m_RingSetReportPage.TemplateIndex + 1).ToString,
+                                                                        (printer.TemplateIndex + 1).ToString,
                                                                         _global.ActiveProject.Scenarios.Count.ToString)
                     Else
                         ' Only scenario pages step through entries in a project report. Other
@@ -50,17 +50,17 @@ Partial Public Class ReportEditor
                     End If
 
                 Case Report.ReportType.RingSetReport
-                    If m_ActiveReportPageEditor.Page.Context = IReportItem.ItemContext.Ring Then
+                    If report_editor.Page.Context = IReportItem.ItemContext.Ring Then
 
                         If m_RingSet IsNot Nothing Then
-                            Me.btn_next_page.Enabled = m_RingSetReportPage.TemplateIndex <> m_RingSet.RingEntities.Count - 1
+                            Me.btn_next_page.Enabled = printer.TemplateIndex <> m_RingSet.RingEntities.Count - 1
                         End If
 
                         Me.lbl_ring_browser_index.Text = String.Format(My.Resources.UI_Strings.str_Ring1,
-                                                                    (m_RingSetReportPage.TemplateIndex + 1).ToString,
+                                                                    (printer.TemplateIndex + 1).ToString,
                                                                     m_RingSet.RingEntities.Count.ToString)
 
-                    ElseIf m_ActiveReportPageEditor.Page.Context = IReportItem.ItemContext.RingSet Then
+                    ElseIf report_editor.Page.Context = IReportItem.ItemContext.RingSet Then
 
                         ' A ring set page in a ring set report follows the scenario's active ring
                         ' set instead of browsing. The index is aligned to that ring set and the
@@ -68,7 +68,7 @@ Partial Public Class ReportEditor
                         If m_Scenario IsNot Nothing AndAlso m_Scenario.ActiveRingSet IsNot Nothing Then
                             Dim index As Integer = m_Scenario.RingSets.IndexOf(m_Scenario.ActiveRingSet)
                             If index >= 0 And index <= m_Scenario.RingSets.Count - 1 Then
-                                m_RingSetReportPage.TemplateIndex = index
+                                printer.TemplateIndex = index
                             End If
                         End If
 
@@ -82,22 +82,22 @@ Partial Public Class ReportEditor
                     End If
 
                 Case Report.ReportType.BlastReport
-                    If m_ActiveReportPageEditor.Page.Context = IReportItem.ItemContext.Ring AndAlso m_Blast IsNot Nothing Then
+                    If report_editor.Page.Context = IReportItem.ItemContext.Ring AndAlso m_Blast IsNot Nothing Then
 
                         Me.lbl_ring_browser_index.Text = String.Format(My.Resources.UI_Strings.str_Ring1,
-                                                                        (m_RingSetReportPage.TemplateIndex + 1).ToString,
+                                                                        (printer.TemplateIndex + 1).ToString,
                                                                         m_Blast.RingEntities.Count.ToString)
-                        Me.btn_next_page.Enabled = m_RingSetReportPage.TemplateIndex <> m_Blast.RingEntities.Count - 1
+                        Me.btn_next_page.Enabled = printer.TemplateIndex <> m_Blast.RingEntities.Count - 1
 
                         ' In a blast report, ring pages cannot take ring set items.
                         Me.btn_items_ringset.Enabled = False
 
-                    ElseIf m_ActiveReportPageEditor.Page.Context = IReportItem.ItemContext.RingSet AndAlso m_Blast IsNot Nothing Then
+                    ElseIf report_editor.Page.Context = IReportItem.ItemContext.RingSet AndAlso m_Blast IsNot Nothing Then
 
                         Me.lbl_ring_browser_index.Text = String.Format(My.Resources.UI_Strings.str_Ring_Set,
-                                                                        (m_RingSetReportPage.TemplateIndex + 1).ToString,
+                                                                        (printer.TemplateIndex + 1).ToString,
                                                                         m_Blast.Ringsets.Count.ToString)
-                        Me.btn_next_page.Enabled = m_RingSetReportPage.TemplateIndex <> m_Blast.Ringsets.Count - 1
+                        Me.btn_next_page.Enabled = printer.TemplateIndex <> m_Blast.Ringsets.Count - 1
 
                         ' Ring set pages in a blast report cannot take ring or slot items.
                         Me.btn_items_ring.Enabled = False
@@ -110,33 +110,33 @@ Partial Public Class ReportEditor
                     End If
 
                 Case Report.ReportType.ScenarioReport
-                    If m_ActiveReportPageEditor.Page.Context = IReportItem.ItemContext.RingSet Then
+                    If report_editor.Page.Context = IReportItem.ItemContext.RingSet Then
 
                         ' An index greater than the ring set count is pulled back to the last ring
                         ' set. With no ring sets this sets -1.
-                        If m_RingSetReportPage.TemplateIndex > m_Scenario.RingSets.Count Then
-                            m_RingSetReportPage.TemplateIndex = m_Scenario.RingSets.Count - 1
+                        If printer.TemplateIndex > m_Scenario.RingSets.Count Then
+                            printer.TemplateIndex = m_Scenario.RingSets.Count - 1
                         End If
 
                         Me.lbl_ring_browser_index.Text = String.Format(My.Resources.UI_Strings.str_Ring_Set,
-                                                                        (m_RingSetReportPage.TemplateIndex + 1).ToString,
+                                                                        (printer.TemplateIndex + 1).ToString,
                                                                         m_Scenario.RingSets.Count.ToString)
-                        Me.btn_next_page.Enabled = m_RingSetReportPage.TemplateIndex <> m_Scenario.RingSets.Count - 1
+                        Me.btn_next_page.Enabled = printer.TemplateIndex <> m_Scenario.RingSets.Count - 1
 
                         ' Blast items are not offered on ring set pages of a scenario report.
                         Me.btn_items_blast.Enabled = False
 
-                    ElseIf m_ActiveReportPageEditor.Page.Context = IReportItem.ItemContext.Blast Then
+                    ElseIf report_editor.Page.Context = IReportItem.ItemContext.Blast Then
 
-                        If m_RingSetReportPage.TemplateIndex > m_Scenario.Blasts.Count Then
-                            m_RingSetReportPage.TemplateIndex = m_Scenario.Blasts.Count - 1
+                        If printer.TemplateIndex > m_Scenario.Blasts.Count Then
+                            printer.TemplateIndex = m_Scenario.Blasts.Count - 1
                         End If
 
                         Me.lbl_ring_browser_index.Visible = True
-                        Me.btn_next_page.Enabled = m_RingSetReportPage.TemplateIndex <> m_Scenario.Blasts.Count - 1
+                        Me.btn_next_page.Enabled = printer.TemplateIndex <> m_Scenario.Blasts.Count - 1
 
                         Me.lbl_ring_browser_index.Text = String.Format(My.Resources.UI_Strings.str_Blast2,
-                                                                    (m_RingSetReportPage.TemplateIndex + 1).ToString,
+                                                                    (printer.TemplateIndex + 1).ToString,
                                                                     m_Scenario.Blasts.Count.ToString)
 
                         ' Ring set items are not offered on blast pages of a scenario report.
@@ -156,8 +156,6 @@ Partial Public Class ReportEditor
     End Sub
 
 
-    Private m_RingSetReportPage As ReportPrintDocument
-    Private m_ActiveReportPageEditor As ReportPageEditor
 
     Private m_Loaded As Boolean
 
@@ -169,12 +167,12 @@ Partial Public Class ReportEditor
 
         Dim item As IReportItem
 
-        logger.Debug("Report page changed.")
-        logger.Debug("Page change source: {0}", a)
+        Log.Debug("Report page changed.")
+        Log.Debug("Page change source: {0}", a)
 
         item = TryCast(a, IReportItem)
         If item IsNot Nothing Then
-            logger.Debug("Setting report item selected in property grid. {0}", item.ToString)
+            Log.Debug("Setting report item selected in property grid. {0}", item.ToString)
         End If
 
         Me.PropertyGrid1.Refresh()
@@ -191,7 +189,7 @@ Partial Public Class ReportEditor
         m_Loaded = True
 
         Me.btn_save.Enabled = True
-        logger.Debug("Report page change handled.")
+        Log.Debug("Report page change handled.")
 
     End Sub
 
@@ -206,8 +204,8 @@ Partial Public Class ReportEditor
         printer_item = TryCast(Me.cbo_print_select_printer.SelectedItem, DevComponents.Editors.ComboItem)
         If printer_item Is Nothing Then Exit Sub
 
-        Dim printer As String = CStr(printer_item.Tag)
-        m_RingSetReportPage.switchToPrinter(printer)
+        Dim printerName As String = CStr(printer_item.Tag)
+        printer.switchToPrinter(printerName)
 
 
     End Sub
@@ -223,7 +221,7 @@ Partial Public Class ReportEditor
         ' Each paper item carries its PaperSize in Tag.
         papersize = CType(paperitem.Tag, PaperSize)
 
-        m_RingSetReportPage.PaperSize = papersize
+        printer.PaperSize = papersize
 
     End Sub
 
@@ -232,8 +230,8 @@ Partial Public Class ReportEditor
 
         ' Adds a 20-pixel margin around the page editor, so an 800 x 1100 editor gives a scroll
         ' area of 820 x 1120.
-        Me.ClientPanel1.AutoScrollMinSize = New Size(Me.m_ActiveReportPageEditor.Width + 20,
-                                                     Me.m_ActiveReportPageEditor.Height + 20)
+        Me.ClientPanel1.AutoScrollMinSize = New Size(Me.report_editor.Width + 20,
+                                                     Me.report_editor.Height + 20)
 
     End Sub
 
@@ -246,26 +244,26 @@ Partial Public Class ReportEditor
     End Sub
 
     Private Sub paste_with_offset(ByVal a As Object, ByVal b As EventArgs) Handles btn_clipboard_paste.Click
-        m_ActiveReportPageEditor.paste(False)
+        report_editor.paste(False)
     End Sub
 
     Private Sub paste_multiple(ByVal a As Object, ByVal b As EventArgs)
-        m_ActiveReportPageEditor.pasteMultiple(Me)
+        report_editor.pasteMultiple(Me)
     End Sub
 
     Private Sub copy(ByVal a As Object, ByVal b As EventArgs) Handles btn_clipboard_copy.Click
-        m_ActiveReportPageEditor.copy()
+        report_editor.copy()
     End Sub
 
     Private Sub cut(ByVal a As Object, ByVal b As EventArgs)
 
 
-        m_ActiveReportPageEditor.cut()
+        report_editor.cut()
 
     End Sub
 
     Private Sub delete_item(ByVal a As Object, ByVal b As EventArgs) Handles btn_items_delete.Click
-        m_ActiveReportPageEditor.DeleteSelection()
+        report_editor.DeleteSelection()
     End Sub
 
     Private Sub delete_report_page(ByVal a As Object, ByVal b As EventArgs)
@@ -291,18 +289,18 @@ Partial Public Class ReportEditor
 
         End If
 
-        index = Me.m_RingSetReportPage.Report.IndexOf(page)
-        Me.m_RingSetReportPage.Report.Remove(page)
+        index = Me.printer.Report.IndexOf(page)
+        Me.printer.Report.Remove(page)
 
         ' A report always keeps at least one page. Removing the last one adds a blank page.
-        If m_RingSetReportPage.Report.Count = 0 Then
+        If printer.Report.Count = 0 Then
 
-            Me.m_RingSetReportPage.Report.Add(New ReportPage)
+            Me.printer.Report.Add(New ReportPage)
 
         End If
 
         ' Selects the page before the removed one, or the first page when index 0 was removed.
-        Me.ReportPageBrowser1.SelectedPage = Me.m_RingSetReportPage.Report(Math.Max(0, index - 1))
+        Me.ReportPageBrowser1.SelectedPage = Me.printer.Report(Math.Max(0, index - 1))
 
     End Sub
 
@@ -314,13 +312,13 @@ Partial Public Class ReportEditor
 
         Dim idx As Integer
 
-        idx = Me.m_RingSetReportPage.Report.IndexOf(Me.ReportPageBrowser1.SelectedPage)
+        idx = Me.printer.Report.IndexOf(Me.ReportPageBrowser1.SelectedPage)
 
 
         If idx > 0 Then
 
 
-            Me.m_RingSetReportPage.Report.Move(idx, idx - 1)
+            Me.printer.Report.Move(idx, idx - 1)
 
         End If
 
@@ -334,12 +332,12 @@ Partial Public Class ReportEditor
 
         Dim idx As Integer
 
-        idx = Me.m_RingSetReportPage.Report.IndexOf(Me.ReportPageBrowser1.SelectedPage)
+        idx = Me.printer.Report.IndexOf(Me.ReportPageBrowser1.SelectedPage)
 
 
-        If idx < Me.m_RingSetReportPage.Report.Count - 1 Then
+        If idx < Me.printer.Report.Count - 1 Then
 
-            Me.m_RingSetReportPage.Report.Move(idx, idx + 1)
+            Me.printer.Report.Move(idx, idx + 1)
 
 
         End If
@@ -351,10 +349,10 @@ Partial Public Class ReportEditor
         Dim d As ExpansionExpressionBuilder
         Dim p As HoleTableItem
 
-        If Me.m_ActiveReportPageEditor Is Nothing OrElse Me.m_ActiveReportPageEditor.SelectedItems.Count() = 0 Then Exit Sub
+        If Me.report_editor Is Nothing OrElse Me.report_editor.SelectedItems.Count() = 0 Then Exit Sub
 
         ' Only the first selected item is used, and only when it is a hole table.
-        p = TryCast(Me.m_ActiveReportPageEditor.SelectedItems(0), HoleTableItem)
+        p = TryCast(Me.report_editor.SelectedItems(0), HoleTableItem)
 
         If p Is Nothing Then Exit Sub
 
@@ -380,10 +378,10 @@ Partial Public Class ReportEditor
 
         Me.slider_page_zoom.Text = String.Format("{0}%", v.ToString)
 
-        If m_ActiveReportPageEditor IsNot Nothing Then
+        If report_editor IsNot Nothing Then
 
             ' The slider value is a percentage, so 150 gives a display scale of 1.5.
-            m_ActiveReportPageEditor.DisplayScale = CType(v / 100.0, Single)
+            report_editor.DisplayScale = CType(v / 100.0, Single)
 
         End If
 
@@ -391,43 +389,43 @@ Partial Public Class ReportEditor
 
     Private Sub report_portrait(ByVal a As Object, ByVal b As EventArgs)
 
-        m_RingSetReportPage.Landscape = False
+        printer.Landscape = False
 
     End Sub
 
     Private Sub report_landscape(ByVal a As Object, ByVal b As EventArgs) Handles btn_print_orientation_landscape.Click
-        m_RingSetReportPage.Landscape = True
+        printer.Landscape = True
     End Sub
 
     Private Sub bring_selection_to_front(ByVal a As Object, ByVal b As EventArgs) Handles mi_arrange_to_front.Click
-        m_ActiveReportPageEditor.BringSelectionToFront()
+        report_editor.BringSelectionToFront()
     End Sub
 
     Private Sub send_selection_to_back(ByVal a As Object, ByVal b As EventArgs) Handles mi_arrange_to_back.Click
-        m_ActiveReportPageEditor.SendSelectionToBack()
+        report_editor.SendSelectionToBack()
     End Sub
 
     Private Sub bring_selection_forward(ByVal a As Object, ByVal b As EventArgs)
-        m_ActiveReportPageEditor.bringSelectionForward()
+        report_editor.bringSelectionForward()
     End Sub
 
     Private Sub bring_selection_backward(ByVal a As Object, ByVal b As EventArgs)
-        m_ActiveReportPageEditor.SendSelectionBackward()
+        report_editor.SendSelectionBackward()
     End Sub
 
     Private Sub select_previous_report_page(ByVal a As Object, ByVal b As EventArgs)
         ' Bounds are not checked here. sync_printer_controls disables the buttons at the ends of
         ' the range.
-        m_RingSetReportPage.TemplateIndex -= 1
+        printer.TemplateIndex -= 1
     End Sub
 
     Private Sub select_next_report_page(ByVal a As Object, ByVal b As EventArgs) Handles btn_next_page.Click
-        m_RingSetReportPage.TemplateIndex += 1
+        printer.TemplateIndex += 1
     End Sub
 
     Private Sub showSettings(ByVal a As Object, ByVal b As EventArgs) Handles btn_settings.Click
 
-        Dim rsf As ReportSettingsForm = New ReportSettingsForm(Me._global, Me.m_RingSetReportPage.Report.ReportSettings)
+        Dim rsf As ReportSettingsForm = New ReportSettingsForm(Me._global, Me.printer.Report.ReportSettings)
 
         rsf.ShowDialog(Me)
 
@@ -442,15 +440,15 @@ Partial Public Class ReportEditor
         Dim p As ReportPage
         Dim index As Integer
 
-        If Me.m_RingSetReportPage.Report.Count = 0 Then
+        If Me.printer.Report.Count = 0 Then
 
-            Me.m_RingSetReportPage.Report.Add(New ReportPage)
+            Me.printer.Report.Add(New ReportPage)
 
         Else
 
             p = Me.ReportPageBrowser1.SelectedPage
-            index = Me.m_RingSetReportPage.Report.IndexOf(p)
-            Me.m_RingSetReportPage.Report.Insert(index + 1, New ReportPage)
+            index = Me.printer.Report.IndexOf(p)
+            Me.printer.Report.Insert(index + 1, New ReportPage)
 
         End If
 
@@ -465,28 +463,28 @@ Partial Public Class ReportEditor
 
         Dim rpd As ReportPrintDocument
 
-        rpd = Me.m_RingSetReportPage
+        rpd = Me.printer
 
-        If Me.m_RingSetReportPage.Report.Template Then
+        If Me.printer.Report.Template Then
 
-            Select Case Me.m_RingSetReportPage.Report.Type
+            Select Case Me.printer.Report.Type
 
                 Case Report.ReportType.ProjectReport
-                    rpd = New ReportPrintDocument(New Report(Me.m_RingSetReportPage.Report, _global.ActiveProject))
+                    rpd = New ReportPrintDocument(New Report(Me.printer.Report, _global.ActiveProject))
 
                 Case Report.ReportType.ScenarioReport
-                    rpd = New ReportPrintDocument(New Report(Me.m_RingSetReportPage.Report, Me.m_Scenario))
+                    rpd = New ReportPrintDocument(New Report(Me.printer.Report, Me.m_Scenario))
 
                 Case Report.ReportType.RingSetReport
-                    rpd = New ReportPrintDocument(New Report(Me.m_RingSetReportPage.Report, Me.m_RingSet))
+                    rpd = New ReportPrintDocument(New Report(Me.printer.Report, Me.m_RingSet))
 
                 Case Report.ReportType.BlastReport
-                    rpd = New ReportPrintDocument(New Report(Me.m_RingSetReportPage.Report, Me.m_Blast))
+                    rpd = New ReportPrintDocument(New Report(Me.printer.Report, Me.m_Blast))
 
             End Select
 
             ' Carries the browsed template entry into the new document.
-            rpd.SelectionIndex = Me.m_RingSetReportPage.TemplateIndex
+            rpd.SelectionIndex = Me.printer.TemplateIndex
             ' Measurement stays suspended while the context properties are assigned one by one. It
             ' is resumed once all of them are set.
             rpd.SuspendMeasurement = True
@@ -499,14 +497,14 @@ Partial Public Class ReportEditor
 
             ' The new document shares the editor's printer settings, so the page range set below
             ' also applies to those settings.
-            rpd.PrinterSettings = Me.m_RingSetReportPage.PrinterSettings
+            rpd.PrinterSettings = Me.printer.PrinterSettings
             rpd.SuspendMeasurement = False
 
         Else
 
-            If Me.m_ActiveReportPageEditor.Page IsNot Nothing Then
+            If Me.report_editor.Page IsNot Nothing Then
 
-                Dim i As Integer = Me.m_RingSetReportPage.Report.IndexOf(Me.m_ActiveReportPageEditor.Page)
+                Dim i As Integer = Me.printer.Report.IndexOf(Me.report_editor.Page)
                 ' For a plain report, the page open in the editor becomes the selection index.
                 rpd.SelectionIndex = i
 
@@ -516,12 +514,12 @@ Partial Public Class ReportEditor
 
         ' The paper size is applied to the document, its default page settings and the printer's
         ' default page settings, so preview and print use the same size.
-        rpd.PaperSize = Me.m_RingSetReportPage.PaperSize
+        rpd.PaperSize = Me.printer.PaperSize
 
-        rpd.DefaultPageSettings.PaperSize = Me.m_RingSetReportPage.PaperSize
-        rpd.DefaultPageSettings.Landscape = Me.m_RingSetReportPage.DefaultPageSettings.Landscape
+        rpd.DefaultPageSettings.PaperSize = Me.printer.PaperSize
+        rpd.DefaultPageSettings.Landscape = Me.printer.DefaultPageSettings.Landscape
 
-        rpd.PrinterSettings.DefaultPageSettings.PaperSize = Me.m_RingSetReportPage.PaperSize
+        rpd.PrinterSettings.DefaultPageSettings.PaperSize = Me.printer.PaperSize
         ' The dialog offers every page by default. A 4-page report gives a range of 1 to 4.
         rpd.PrinterSettings.MinimumPage = 1
         rpd.PrinterSettings.FromPage = 1
@@ -535,15 +533,15 @@ Partial Public Class ReportEditor
 #Region " Item Insertion Actions "
 
     Private Sub insert_image(ByVal a As Object, ByVal b As EventArgs)
-        Me.m_ActiveReportPageEditor.InsertionType = GetType(ImageItem)
+        Me.report_editor.InsertionType = GetType(ImageItem)
     End Sub
 
     Private Sub insert_text_area(ByVal a As Object, ByVal b As EventArgs) Handles mi_item_text.Click
-        Me.m_ActiveReportPageEditor.InsertionType = GetType(TextItem)
+        Me.report_editor.InsertionType = GetType(TextItem)
     End Sub
 
     Private Sub insert_picture_text(ByVal a As Object, ByVal b As EventArgs) Handles mi_item_image.Click
-        Me.m_ActiveReportPageEditor.InsertionType = GetType(ImageItem)
+        Me.report_editor.InsertionType = GetType(ImageItem)
     End Sub
 
 #End Region

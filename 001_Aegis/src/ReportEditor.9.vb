@@ -19,8 +19,8 @@ Partial Public Class ReportEditor
     Implements INotifyPropertyChanged
 
     Private Sub chb_cad_view_automatic_CheckedChanged(sender As Object, e As EventArgs) Handles chb_cad_view_automatic.CheckedChanged
-        If m_cntr Is Nothing OrElse m_cntr.SelectedItems.Count() = 0 Then Return
-        For Each item In m_cntr.SelectedItemsCollection.Where(Function(i) TypeOf (i) Is CadViewItem)
+        If report_editor Is Nothing OrElse report_editor.SelectedItems.Count() = 0 Then Return
+        For Each item In report_editor.SelectedItemsCollection.Where(Function(i) TypeOf (i) Is CadViewItem)
             With CType(item, CadViewItem)
                 ' This Return leaves the whole handler, so selected items after one without a
                 ' viewport keep their old scale.
@@ -33,8 +33,8 @@ Partial Public Class ReportEditor
     End Sub
 
     Private Sub chb_slot_view_automatic_CheckedChanged(sender As Object, e As EventArgs) Handles chb_slot_view_automatic.CheckedChanged
-        If m_cntr Is Nothing OrElse m_cntr.SelectedItems.Count() = 0 Then Return
-        For Each item In m_cntr.SelectedItemsCollection.Where(Function(i) TypeOf (i) Is SlotViewItem)
+        If report_editor Is Nothing OrElse report_editor.SelectedItems.Count() = 0 Then Return
+        For Each item In report_editor.SelectedItemsCollection.Where(Function(i) TypeOf (i) Is SlotViewItem)
             With CType(item, SlotViewItem)
                 ' This Return leaves the whole handler, so selected items after one without a
                 ' viewport keep their old scale.
@@ -47,11 +47,11 @@ Partial Public Class ReportEditor
     End Sub
 
     Private Sub slider_slot_view_ValueChanged(sender As Object, e As EventArgs) Handles slider_slot_view.ValueChanged
-        If m_cntr Is Nothing Then Return
-        If m_cntr.SelectedItems.Count() = 0 Then Return
+        If report_editor Is Nothing Then Return
+        If report_editor.SelectedItems.Count() = 0 Then Return
         ' The slider works in thousandths, so a value of 1500 gives a scale of 1.5.
         Dim slot_scale As Single = slider_slot_view.Value / 1000.0F
-        For Each item In m_cntr.SelectedItemsCollection.Where(Function(i) TypeOf (i) Is SlotViewItem)
+        For Each item In report_editor.SelectedItemsCollection.Where(Function(i) TypeOf (i) Is SlotViewItem)
             Dim slot_view = TryCast(item, SlotViewItem)
             ' Only fixed-scale items take the slider value. Automatic items (scale 0) stay
             ' automatic.
@@ -66,45 +66,45 @@ Partial Public Class ReportEditor
     End Sub
 
     Private Sub mi_ringset_hole_table_Click(sender As Object, e As EventArgs) Handles mi_ringset_hole_table.Click
-        m_cntr.InsertionType = GetType(HoleTableItem)
-        m_cntr.InsertionParameter = 1
+        report_editor.InsertionType = GetType(HoleTableItem)
+        report_editor.InsertionParameter = 1
     End Sub
 
     Private Sub mi_ringset_technical_data_Click(sender As Object, e As EventArgs)
-        m_cntr.InsertionType = GetType(TechnicalDataItem)
+        report_editor.InsertionType = GetType(TechnicalDataItem)
     End Sub
 
     Private Sub mi_ring_azimuth_Click(sender As Object, e As EventArgs) Handles mi_ring_azimuth.Click
-        m_cntr.InsertionType = GetType(AzimuthItem)
+        report_editor.InsertionType = GetType(AzimuthItem)
     End Sub
 
     Private Sub mi_project_legend_Click(sender As Object, e As EventArgs) Handles mi_project_legend.Click
-        m_cntr.InsertionType = GetType(LegendItem)
+        report_editor.InsertionType = GetType(LegendItem)
     End Sub
 
     Private Sub mi_project_comparison_Click(sender As Object, e As EventArgs) Handles mi_project_comparison.Click
-        m_cntr.InsertionType = GetType(ComparisonItem)
+        report_editor.InsertionType = GetType(ComparisonItem)
     End Sub
 
     Private Sub mi_ringset_length_diameter_Click(sender As Object, e As EventArgs) Handles mi_ringset_length_diameter.Click
-        m_cntr.InsertionType = GetType(LengthDiameterItem)
+        report_editor.InsertionType = GetType(LengthDiameterItem)
     End Sub
 
     Private Sub mi_project_reference_line_Click(sender As Object, e As EventArgs) Handles mi_project_reference_line.Click
-        m_cntr.InsertionType = GetType(ReferenceLineItem)
+        report_editor.InsertionType = GetType(ReferenceLineItem)
         ' The insertion parameter tells the reference line which report level it belongs to, from
         ' 1 for project to 4 for blast, and 5 for any other type.
-        Select Case m_report_page.Report.Type
+        Select Case printer.Report.Type
             Case Report.ReportType.ProjectReport
-                m_cntr.InsertionParameter = 1
+                report_editor.InsertionParameter = 1
             Case Report.ReportType.ScenarioReport
-                m_cntr.InsertionParameter = 2
+                report_editor.InsertionParameter = 2
             Case Report.ReportType.RingSetReport
-                m_cntr.InsertionParameter = 3
+                report_editor.InsertionParameter = 3
             Case Report.ReportType.BlastReport
-                m_cntr.InsertionParameter = 4
+                report_editor.InsertionParameter = 4
             Case Else
-                m_cntr.InsertionParameter = 5
+                report_editor.InsertionParameter = 5
         End Select
     End Sub
 
@@ -160,22 +160,22 @@ Partial Public Class ReportEditor
     End Sub
 
     Private Sub btn_save_as_Click(sender As Object, e As EventArgs) Handles btn_save_as.Click
-        If m_report_page.Report.Template Then 'This is a template, save as should make copy
+        If printer.Report.Template Then 'This is a template, save as should make copy
             ' The clone keeps the ID, file name and description so a cancelled naming dialog can
             ' restore them.
-            Dim optional_old_report = m_report_page.Report.Clone() 'Clone existing report before we overwrite it
+            Dim optional_old_report = printer.Report.Clone() 'Clone existing report before we overwrite it
 
             ' An empty file name makes SaveReportAndProject write a new template file instead of
             ' overwriting the current one.
-            m_report_page.Report.FileName = String.Empty
-            SaveReportAndProject(Nothing, String.Format(UI_Strings.str_Report_ID, m_report_page.Report.ID))
+            printer.Report.FileName = String.Empty
+            SaveReportAndProject(Nothing, String.Format(UI_Strings.str_Report_ID, printer.Report.ID))
 
             ' The file name is set only when the save goes through, so an empty one here means the
             ' dialog was cancelled.
-            If String.IsNullOrEmpty(m_report_page.Report.FileName) Then 'user has clicked cancel so we should set the report back to what it was.
-                m_report_page.Report.ID = optional_old_report.ID
-                m_report_page.Report.FileName = optional_old_report.FileName
-                m_report_page.Report.Description = optional_old_report.Description
+            If String.IsNullOrEmpty(printer.Report.FileName) Then 'user has clicked cancel so we should set the report back to what it was.
+                printer.Report.ID = optional_old_report.ID
+                printer.Report.FileName = optional_old_report.FileName
+                printer.Report.Description = optional_old_report.Description
             Else
                 m_old_report = optional_old_report 'Save oldreport since we might need it
             End If
@@ -197,7 +197,7 @@ Partial Public Class ReportEditor
     End Sub
 
     Private Sub SaveReport(ByVal a As FormClosingEventArgs)
-        If Not m_report_page.Report.Template Then
+        If Not printer.Report.Template Then
             SaveReportAsProject(a)
         Else
             SaveReportAndProject(a)
@@ -235,8 +235,8 @@ Partial Public Class ReportEditor
                 Case Else
 
                     ' Thumbnails are drawn from the first page at 48 and 256 pixels square.
-                    Me.CurrentReport.Thumbnail = m_report_page.generateThumbnail(CurrentReport(0), 48, 48)
-                    CurrentReport.LargeThumbnail = m_report_page.generateThumbnail(CurrentReport(0), 256, 256)
+                    Me.CurrentReport.Thumbnail = printer.generateThumbnail(CurrentReport(0), 48, 48)
+                    CurrentReport.LargeThumbnail = printer.generateThumbnail(CurrentReport(0), 256, 256)
 
                     Dim binary_report = New BinaryReport(CurrentReport)
                     BinaryReport.UpdateReportInCollection(binary_report, m_breport, reports)
@@ -256,7 +256,7 @@ Partial Public Class ReportEditor
     End Sub
 
     Private Sub SaveReportAndProject(ByVal a As FormClosingEventArgs, Optional ByVal newName As String = "")
-        Dim reports = ReportBinarySaveFactory.LoadReportTemplatesOfType(m_report_page.Report.Type, String.Empty, True)
+        Dim reports = ReportBinarySaveFactory.LoadReportTemplatesOfType(printer.Report.Type, String.Empty, True)
         Dim diag = SaveReportAsTo(reports, a, newName)
         ' The loaded templates are needed only for the duplicate-name check, so they are disposed
         ' before saving.
@@ -267,14 +267,14 @@ Partial Public Class ReportEditor
             Case DialogResult.No 'User has decided not to exit
                 If a IsNot Nothing Then a.Cancel = True
             Case Else
-                m_report_page.Report.Thumbnail = m_report_page.generateThumbnail(m_report_page.Report(0), 48, 48)
-                m_report_page.Report.LargeThumbnail = m_report_page.generateThumbnail(m_report_page.Report(0), 256, 256)
-                If String.IsNullOrWhiteSpace(m_report_page.Report.FileName) Then
-                    m_report_page.Report.FileName = ReportBinarySaveFactory.SaveReportTemplateOfType(m_report_page.Report, m_report_page.Report.Type, False, "")
+                printer.Report.Thumbnail = printer.generateThumbnail(printer.Report(0), 48, 48)
+                printer.Report.LargeThumbnail = printer.generateThumbnail(printer.Report(0), 256, 256)
+                If String.IsNullOrWhiteSpace(printer.Report.FileName) Then
+                    printer.Report.FileName = ReportBinarySaveFactory.SaveReportTemplateOfType(printer.Report, printer.Report.Type, False, "")
                 Else
-                    ReportBinarySaveFactory.SaveToFile(m_report_page.Report, m_report_page.Report.FileName)
+                    ReportBinarySaveFactory.SaveToFile(printer.Report, printer.Report.FileName)
                 End If
-                m_old_report = m_report_page.Report
+                m_old_report = printer.Report
                 m_report_changed = False
         End Select
     End Sub
@@ -282,7 +282,7 @@ Partial Public Class ReportEditor
     Private Function SaveReportAsTo(ByVal reports As IEnumerable(Of Report), ByVal a As FormClosingEventArgs, Optional ByVal new_name As String = "") As DialogResult
         Dim called_from_closing As Boolean = a IsNot Nothing
         'Report may not have its Id set in which case we need to get one from the user
-        If String.IsNullOrEmpty(new_name) AndAlso Not String.IsNullOrEmpty(m_report_page.Report.ID) Then
+        If String.IsNullOrEmpty(new_name) AndAlso Not String.IsNullOrEmpty(printer.Report.ID) Then
             Return DialogResult.None
         Else
             Dim Id = If(String.IsNullOrEmpty(new_name), UI_Strings.str_Report, new_name)
@@ -299,7 +299,7 @@ Partial Public Class ReportEditor
             Do
                 Using Dlg = New IdAndDescriptionDialog2(If(m_old_report.Template, UI_Strings.str_Name_Report_Template, UI_Strings.str_New_Report_Name))
                     Dlg.Id = reportId
-                    Dlg.Description = m_report_page.Report.Description
+                    Dlg.Description = printer.Report.Description
                     Dlg.ShowDialog(Me)
                     Select Case Dlg.DialogResult
                         Case DialogResult.OK
@@ -308,8 +308,8 @@ Partial Public Class ReportEditor
                                 MessageBox.Show(Me, template_text, UI_Strings.str_Duplicate_Name, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                 Continue Do
                             Else
-                                m_report_page.Report.ID = Dlg.Id
-                                m_report_page.Report.Description = If(Dlg.Description Is Nothing, "", Dlg.Description)
+                                printer.Report.ID = Dlg.Id
+                                printer.Report.Description = If(Dlg.Description Is Nothing, "", Dlg.Description)
                                 Exit Do
                             End If
                         Case Else
@@ -335,8 +335,8 @@ Partial Public Class ReportEditor
     ''' Changing interleaving marks the report as changed so Save becomes available.
     ''' </summary>
     Private Sub chb_print_interleave_pages_CheckChanged(sender As Object, e As EventArgs)
-        If Not Me.m_report_page Is Nothing AndAlso Not Me.m_report_page.Report Is Nothing Then
-            Me.m_report_page.Report.InterleavePages = Me.chb_print_interleave_pages.Checked
+        If Not Me.printer Is Nothing AndAlso Not Me.printer.Report Is Nothing Then
+            Me.printer.Report.InterleavePages = Me.chb_print_interleave_pages.Checked
             Me.m_report_changed = True
             Me.btn_save.Enabled = True
         End If

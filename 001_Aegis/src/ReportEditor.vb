@@ -84,8 +84,6 @@ Partial Public Class ReportEditor
     Private Const MAX_PAGE_ZOOM As Integer = 1000
 
 
-    Private m_report_printing_document As ReportPrintDocument
-    Private m_report_page_editor As ReportPageEditor
     Private m_ringset As RingSet
     Private m_blast As Blast
     Private m_scenario As Scenario
@@ -103,12 +101,6 @@ Partial Public Class ReportEditor
     ''' instance replaces it for all of them.
     ''' </summary>
     Private Shared m_logger As Serilog.ILogger
-    ''' <summary>
-    ''' Bound controls refresh only when this event is raised with the exact name of the changed
-    ''' property. A name that does not match any property raises no error, and the bound controls
-    ''' simply keep showing the old value.
-    ''' </summary>
-    Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
 
     Private m_style As Theme.SupportedStyle
 #End Region

@@ -349,15 +349,15 @@ Public Class ReportPageBrowser
                     Dim lIcon As Image = Nothing
                     Select Case lTuple.Item1.Context
                         Case IReportItem.ItemContext.Scenario
-                            lIcon = SharedResources.scenario_16x16
+                            lIcon = My.Resources.scenario_16x16
                         Case IReportItem.ItemContext.Blast
-                            lIcon = SharedResources.blast_16x16
+                            lIcon = My.Resources.blast_16x16
                         Case IReportItem.ItemContext.Ring
-                            lIcon = SharedResources.ring_16x16
+                            lIcon = My.Resources.ring_16x16
                         Case IReportItem.ItemContext.Slot
-                            lIcon = SharedResources.slot_pattern_16x16
+                            lIcon = My.Resources.slot_pattern_16x16
                         Case IReportItem.ItemContext.RingSet
-                            lIcon = SharedResources.ring_collection_closed_16x16
+                            lIcon = My.Resources.ring_collection_closed_16x16
                     End Select
                     If lIcon IsNot Nothing Then
                         ' The icon box overlaps the thumbnail's bottom-right corner by 6 px. The

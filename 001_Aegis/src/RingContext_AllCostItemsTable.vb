@@ -213,7 +213,7 @@ Public Class RingContext_AllCostItemsTable
         _displayedUnit = CType(reader.ReadInt32(), CostModelTableItemHelper.DisplayedUnitType)
 
         ' The flag and the base table data exist only from stored version 2 on. The writer emits
-        ' them only for v7_6 and later, so versions 1 and 2 must keep matching those releases.
+        ' them only for Aegis_2021_3 and later, so versions 1 and 2 must keep matching those releases.
         If readVersion >= 2 AndAlso reader.ReadBoolean() Then
             MyBase.ReadFromChild(inputStream)
         End If
@@ -235,7 +235,7 @@ Public Class RingContext_AllCostItemsTable
         WriteVersion(writer, saveAsReleaseVersion)
         writer.Write(CInt(_displayedUnit))
 
-        If saveAsReleaseVersion >= Version.v7_6 Then
+        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             writer.Write(True)
 
             MyBase.WriteFromChild(outputStream, saveAsReleaseVersion)
@@ -248,12 +248,12 @@ Public Class RingContext_AllCostItemsTable
 
 #Region "IO"
     Private Sub WriteVersion(writer As BinaryWriter, saveAsReleaseVersion As Version)
-        ' Only v7_1 (stored as 1) and v7_6 or later can be written. Any other target release
+        ' Only Aegis_2021_2 (stored as 1) and Aegis_2021_3 or later can be written. Any other target release
         ' throws.
         Select Case saveAsReleaseVersion
-            Case Version.v7_1
+            Case calmeZo.Aegis.Base.Version.Aegis_2021_2
                 writer.Write(1)
-            Case Is >= Version.v7_6
+            Case Is >= calmeZo.Aegis.Base.Version.Aegis_2021_3
                 writer.Write(_CURRENT_VERSION)
             Case Else
                 Throw New VersionToWriteNotSupportedException(Me)

@@ -258,7 +258,7 @@ Public ReadOnly Property Columns() As ObservableCollectionWithElementPropertyCha
 
         ' Every release that writes version 2 writes the flag as True, so ReadFromStream always
         ' finds child data in streams from those releases.
-        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.R1900_16 Then
+        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             writer.Write(True)
             WriteFromChild(outputStream, saveAsReleaseVersion)
         End If
@@ -268,14 +268,14 @@ Public ReadOnly Property Columns() As ObservableCollectionWithElementPropertyCha
     End Sub
 
     ''' <summary>
-    ''' Only R1800_71 (version 1) and R1900_16 or later (version 2) can be written. Any other target
+    ''' Only Aegis_2021_2 (version 1) and Aegis_2021_3 or later (version 2) can be written. Any other target
     ''' release throws before the item's own data is written.
     ''' </summary>
     Private Sub WriteVersion(writer As System.IO.BinaryWriter, saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
         Select Case saveAsReleaseVersion
-            Case calmeZo.Aegis.Base.Version.R1800_71
+            Case calmeZo.Aegis.Base.Version.Aegis_2021_2
                 writer.Write(1)
-            Case Is >= calmeZo.Aegis.Base.Version.R1900_16
+            Case Is >= calmeZo.Aegis.Base.Version.Aegis_2021_3
                 writer.Write(_CURRENT_VERSION)
             Case Else
                 Throw New calmeZo.Utilities.Serialization.Binary.VersionToWriteNotSupportedException(Me)

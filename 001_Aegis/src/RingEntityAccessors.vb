@@ -122,6 +122,12 @@ Public Module RingEntityAccessors
 		Return uniquePrimer
 	End Function
 
+	''' <summary>The names of the primers the charges' priming points use.</summary>
+	<Runtime.CompilerServices.Extension()>
+	Public Function GetUniquePrimerNames(charges As IEnumerable(Of UUBase.Common.Core.Charge)) As HashSet(Of String)
+		Return New HashSet(Of String)(charges.SelectMany(Function(c) c.primingPoints).Where(Function(p) p.Primer IsNot Nothing).Select(Function(p) p.Primer.Name))
+	End Function
+
 	<Runtime.CompilerServices.Extension()>
 	Public Function GetUniquePrimerNames(re As RingEntity) As HashSet(Of String)
 		If re Is Nothing OrElse re.Ring Is Nothing Then Return New HashSet(Of String)()
@@ -259,6 +265,14 @@ Public Module RingEntityAccessors
 
 #Region "Projections"
 
+	''' <summary>
+	''' The offsets along the line where it crosses the meshes in the plane, sorted; unless
+	''' includeNegative, only those ahead of the line's origin.
+	''' </summary>
+	Private Function GetAABBIntersectionOffsets(meshes As IEnumerable(Of AegisMesh), line As Line, plane As Plane3, includeNegative As Boolean) As SortedSet(Of Double)
+		Return LineSegment.getPositiveComponents(line, Mesh.getSegments(plane, meshes), Not includeNegative, 0.00001)
+	End Function
+
 	<Runtime.CompilerServices.Extension()>
 	Public Function GetCentroidsProjectedToWalls(ring As RingEntity, centroid As Point3) As List(Of Point3)
 		Dim projectionPoints = New List(Of Point3)()
@@ -287,8 +301,8 @@ Public Module RingEntityAccessors
 
 		' Offsets come back in a SortedSet, so ElementAtOrDefault(0) below takes the smallest
 		' offset along each ray.
-		leftProjected = Utils.MeshMath.GetAABBIntersectionOffsets(meshes, leftLine, projectingCoordinates, False)
-		rightProjected = Utils.MeshMath.GetAABBIntersectionOffsets(meshes, rightLine, projectingCoordinates, False)
+		leftProjected = GetAABBIntersectionOffsets(meshes, leftLine, projectingCoordinates, False)
+		rightProjected = GetAABBIntersectionOffsets(meshes, rightLine, projectingCoordinates, False)
 
 		' Esto puede arrojar resultados en los que no hay intersección, a veces porque el sentido es el opuesto, y otras porque efectivamente no hay tal intersección. En estos casos se vuelve a intentar con la dirección opuesta.
 
@@ -296,7 +310,7 @@ Public Module RingEntityAccessors
 
 			' The line is replaced together with the offsets, so the point at the end is built on
 			' the same line whose offset was found.
-			leftLine = New Line(centroid, -1.0 * projectingCoordinates.uVector) : leftProjected = Utils.MeshMath.GetAABBIntersectionOffsets(meshes, leftLine, projectingCoordinates, False)
+			leftLine = New Line(centroid, -1.0 * projectingCoordinates.uVector) : leftProjected = GetAABBIntersectionOffsets(meshes, leftLine, projectingCoordinates, False)
 			' If one side finds nothing the method returns an empty list, so the result holds
 			' either no points or exactly two, left then right.
 			If leftProjected Is Nothing OrElse leftProjected.Count = 0 Then Return projectionPoints
@@ -305,7 +319,7 @@ Public Module RingEntityAccessors
 
 		If rightProjected Is Nothing OrElse rightProjected.Count = 0 Then
 
-			rightLine = New Line(centroid, -1.0 * projectingCoordinates.uVector) : rightProjected = Utils.MeshMath.GetAABBIntersectionOffsets(meshes, rightLine, projectingCoordinates, False)
+			rightLine = New Line(centroid, -1.0 * projectingCoordinates.uVector) : rightProjected = GetAABBIntersectionOffsets(meshes, rightLine, projectingCoordinates, False)
 			If rightProjected Is Nothing OrElse rightProjected.Count = 0 Then Return projectionPoints
 
 		End If
@@ -342,21 +356,21 @@ Public Module RingEntityAccessors
 		Dim leftLine As Line = New Line(centroid, projectingCoordinates.vVector) ' P0 + t * v0
 		Dim rightLine As Line = New Line(centroid, -1.0 * projectingCoordinates.vVector) ' Cambiamos el sentido del vector director
 
-		leftProjected = Utils.MeshMath.GetAABBIntersectionOffsets(meshes, leftLine, projectingCoordinates, False)
-		rightProjected = Utils.MeshMath.GetAABBIntersectionOffsets(meshes, rightLine, projectingCoordinates, False)
+		leftProjected = GetAABBIntersectionOffsets(meshes, leftLine, projectingCoordinates, False)
+		rightProjected = GetAABBIntersectionOffsets(meshes, rightLine, projectingCoordinates, False)
 
 		' Esto puede arrojar resultados en los que no hay intersección, a veces porque el sentido es el opuesto, y otras porque efectivamente no hay tal intersección. En estos casos se vuelve a intentar con la dirección opuesta.
 
 		If leftProjected Is Nothing OrElse leftProjected.Count = 0 Then
 
-			leftLine = New Line(centroid, -1.0 * projectingCoordinates.vVector) : leftProjected = Utils.MeshMath.GetAABBIntersectionOffsets(meshes, leftLine, projectingCoordinates, False)
+			leftLine = New Line(centroid, -1.0 * projectingCoordinates.vVector) : leftProjected = GetAABBIntersectionOffsets(meshes, leftLine, projectingCoordinates, False)
 			If leftProjected Is Nothing OrElse leftProjected.Count = 0 Then Return projectionPoints
 
 		End If
 
 		If rightProjected Is Nothing OrElse rightProjected.Count = 0 Then
 
-			rightLine = New Line(centroid, -1.0 * projectingCoordinates.vVector) : rightProjected = Utils.MeshMath.GetAABBIntersectionOffsets(meshes, rightLine, projectingCoordinates, False)
+			rightLine = New Line(centroid, -1.0 * projectingCoordinates.vVector) : rightProjected = GetAABBIntersectionOffsets(meshes, rightLine, projectingCoordinates, False)
 			If rightProjected Is Nothing OrElse rightProjected.Count = 0 Then Return projectionPoints
 
 		End If
@@ -427,7 +441,7 @@ Public Module RingEntityAccessors
 			' The pivot with the smallest CalculateContinuousDistance along the hole polyline
 			' wins. Ties keep the earlier one because the comparison is strict, and the sorted
 			' input makes that the pivot nearest the origin.
-			Dim distAlongHole = hole.Polyline.CalculateContinuousDistance(pivot)
+			Dim distAlongHole = hole.Polyline.CalculateDistance(pivot)
 			If Not distAlongHole < min Then Continue For
 			min = distAlongHole
 			resultPivot = pivot
@@ -448,7 +462,9 @@ Public Module RingEntityAccessors
 		' Holes are sorted in a frame at the reference point, rotated by the plane normal's
 		' azimuth minus pi. A Nothing result from the sort is turned into an empty list.
 		Dim coords As CoordinatePlane3 = New CoordinatePlane3(re.ReferencePoint, re.Ring.plane.normal.azimuth - Math.PI, 0, 0)
-		Return If(list.SortHolesByPosition(coords, re.getDrillDirection(), If(clockwise, UUBase.Common.Core.HoleSortOrderEnum.HoleSortOrderReference.Clockwise, UUBase.Common.Core.HoleSortOrderEnum.HoleSortOrderReference.Counterclockwise), re.Ring.Slot), New List(Of UUBase.Common.Core.Hole)())
+		Dim holes As New UUBase.Common.Core.HoleCollection()
+		For Each h In list : holes.Add(h) : Next
+		Return If(holes.SortHolesByPosition(coords, re.getDrillDirection(), If(clockwise, UUBase.Common.Core.HoleSortOrderEnum.HoleSortOrderReference.Clockwise, UUBase.Common.Core.HoleSortOrderEnum.HoleSortOrderReference.Counterclockwise), re.Ring.Slot), New List(Of UUBase.Common.Core.Hole)())
 	End Function
 
 #End Region

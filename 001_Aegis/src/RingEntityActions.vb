@@ -196,6 +196,13 @@ Public Class RingEntityNaturalSortComparer
 
     Private _lookAhead As Dictionary(Of String, String())
 
+    ''' <summary>Compares rings by the column given; reverse True sorts ascending.</summary>
+    Public Sub New(sortOption As TableSortOptions.RingSortOrderOptions, reverse As Boolean)
+        _sortOption = sortOption
+        _reverse = reverse
+        _lookAhead = New Dictionary(Of String, String())
+    End Sub
+
     Private Function Compare(curRing As RingEntity, nextRing As RingEntity) As Integer _
                             Implements IComparer(Of RingEntity).Compare
 

@@ -91,7 +91,10 @@ Public Module RingEntityBinarySerialization
         ' position in the stream.
         re.VolumeMeshColor_DEPRECATED = ser.ReadColor()
         If ser.ReadBoolean() Then re.VolumeMesh_DEPRECATED = New AegisMesh(stream)
-        If ser.ReadBoolean() Then re.VolumeMeshEvaluationResults_DEPRECATED = New Aegis.BlockModelEvaluation.MeshEvaluationResults(stream)
+        If ser.ReadBoolean() Then
+            re.VolumeMeshEvaluationResults_DEPRECATED = New Aegis.BlockModelEvaluation.MeshEvaluationResults()
+            re.VolumeMeshEvaluationResults_DEPRECATED.Read(stream)
+        End If
         re.SlotWasManuallyChanged = ser.ReadBoolean()
 
         Return re

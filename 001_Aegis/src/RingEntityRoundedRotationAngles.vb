@@ -233,7 +233,7 @@ Public Module RingEntityRoundedRotationAngles
         If TypeOf object1 Is Hole AndAlso TypeOf object2 Is Hole Then
             ' Only the rounded clone's rotation angle is used. The ring's own hole instance is the
             ' one moved.
-            updateHole(CType(object1, Hole), CType(object2, Hole).CalculateRotationAngle(entity.Ring), entity)
+            updateHole(CType(object1, Hole), CType(object2, Hole).CalculateRotationAngle(False), entity)
         ElseIf TypeOf object1 Is Slot AndAlso TypeOf object2 Is Slot Then
             updateSlot(CType(object1, Slot), CType(object2, Slot), entity)
         Else
@@ -372,6 +372,8 @@ Public Module RingEntityRoundedRotationAngles
         ' UpdateObject commits a choice.
         clone = UUBase.Common.Core.HoleFactory.BinaryStreamClone(sourceHole)
         If clone Is Nothing Then Return Nothing
+        ' The copy is measured in the ring of the hole it stands for.
+        clone.Ring = sourceHole.Ring
 
         Dim rounder As New Rounding(roundingOption, roundTo)
 

@@ -115,20 +115,20 @@ Public Class RingHoleCostTableHeader
                 col_value = costItem.CostModelRuleName
             Case TableField.CostObjectQuantity
                 cost = _roundingProvider.Round(costItem.Quantity)
-                qstr = cost.ToString(UI_FormattingStrings.strFormatNoDecimal)
+                qstr = cost.ToString(My.Resources.strFormatNoDecimal)
                 ' Quantity puts a space before its units, while cost columns add the currency
                 ' symbol with no space. With "120", "kg" and "$", the cells read "120 kg" and
                 ' "120$".
                 col_value = If(_unitPostfix = PostfixOptions.Values, String.Format("{0} {1}", qstr, costItem.CostModelRuleUnits), qstr)
             Case TableField.CostObjectUnitCost
                 cost = _roundingProvider.Round(costItem.CostModelRuleCost)
-                Dim str = cost.ToString(UI_FormattingStrings.strFormatNoDecimal)
+                Dim str = cost.ToString(My.Resources.strFormatNoDecimal)
                 col_value = If(_unitPostfix = PostfixOptions.Values, String.Format("{0}{1}", str, currency_symbol), str)
             Case TableField.CostObjectUnit
                 col_value = costItem.CostModelRuleUnits
             Case TableField.CostObjectTotal
                 total = _roundingProvider.Round(costItem.TotalCostOfItem)
-                Dim str = total.ToString(UI_FormattingStrings.strFormatNoDecimal)
+                Dim str = total.ToString(My.Resources.strFormatNoDecimal)
                 col_value = If(_unitPostfix = PostfixOptions.Values, String.Format("{0}{1}", str, currency_symbol), str)
             Case TableField.Blast
                 col_value = costItem.BlastId
@@ -162,7 +162,7 @@ Public Class RingHoleCostTableHeader
                 ' units, rows of 1.4 and 1.4 show 1 and 1, but the total shows 3. An empty list
                 ' gives 0. A null list throws.
                 total = data.Sum(Function(s) s.TotalCostOfItem)
-                Dim str = _roundingProvider.Round(total).ToString(UI_FormattingStrings.strFormatNoDecimal)
+                Dim str = _roundingProvider.Round(total).ToString(My.Resources.strFormatNoDecimal)
                 Return If(_unitPostfix = PostfixOptions.Values, String.Format("{0}{1}", str, currentySymbol), str)
             Case Else
                 Return String.Empty

@@ -1,5 +1,9 @@
 Partial Public Class RingLaserLineMarker
     Inherits RingMarker
+    Public Sub New(ring As RingEntity, markerLength As Double)
+        MyBase.New(ring, markerLength)
+    End Sub
+
     ''' <summary>
     ''' Nothing in this class constrains its sign or units.
     ''' </summary>

@@ -7,6 +7,23 @@ Partial Public Class RingMarker
         Me.New(ring, 10)
     End Sub
 
+    ''' <summary>
+    ''' The ring's marker: a line of the given length through its reference point, across the ring
+    ''' (along the ring plane's first axis), with the ring's name, stope (ring set), azimuth and
+    ''' plane.
+    ''' </summary>
+    Public Sub New(ring As RingEntity, markerLength As Double)
+        Me.Ring = ring
+        RingName = ring.Id
+        StopeName = If(ring.RingSet IsNot Nothing, ring.RingSet.ID, String.Empty)
+        RingAzimuth = ring.Azimuth
+        RingPlane = ring.GetCoordinateSystem()
+        RingNormal = RingPlane.normal
+        MarkerCenter = ring.ReferencePoint
+        Dim halfLine As Vector3 = RingPlane.uVector.Normalize() * (markerLength / 2)
+        MarkerLine = New PiecewiseLinearPath3({MarkerCenter - halfLine, MarkerCenter + halfLine})
+    End Sub
+
     Public Property MarkerLine As PiecewiseLinearPath3
 
     Public Property MarkerCenter As Point3

@@ -10,6 +10,15 @@ Partial Public Class RingMarkerLineDisplaySettingsSection
     Private _ring_marker_settings As RingMarkerLineDisplaySettings
     Private m_options As RingMarkerLineDisplaySettingsSectionController
 
+    ''' <summary>The page of the ring marker lines' display settings.</summary>
+    Public Sub New(global_settings As GlobalSettings, settings As RingMarkerLineDisplaySettings)
+        MyBase.New(global_settings, settings)
+        InitializeComponent()
+        _ring_marker_settings = settings
+        InitializeSettings()
+        SetupDataBindings()
+    End Sub
+
     Private Sub InitializeSettings()
         Me.m_options = New RingMarkerLineDisplaySettingsSectionController(Me._ring_marker_settings)
 
@@ -24,8 +33,8 @@ Partial Public Class RingMarkerLineDisplaySettingsSection
 
         ' Display units follow the active project's metric setting; the bound value itself is in
         ' meters.
-        Me.dui_ring_marker_fixed_length.Initialize(New LengthConverter(),
-                                      1, 3, ActiveProject.Metric)
+        ControlExtensions.Initialize(Me.dui_ring_marker_fixed_length, New LengthConverter(),
+                                      1, 3, _global IsNot Nothing AndAlso _global.ActiveProject IsNot Nothing AndAlso _global.ActiveProject.Metric, 3)
 
         If Me._ring_marker_settings IsNot Nothing Then
 
@@ -55,13 +64,12 @@ Partial Public Class RingMarkerLineDisplaySettingsSection
 
         'BOUNDLength
         Me.dui_ring_marker_fixed_length.DataBindings.Clear()
-        ' The length binds to the controller rather than to the settings, and is not guarded by
-        ' the null checks used for the other bindings.
-        Me.dui_ring_marker_fixed_length.DataBindings.Add(New Binding(NameOf(DoubleUnitInput3.LengthInMeters), Me.m_options, NameOf(RingMarkerLineDisplaySettingsSectionController.LengthInMeters), True, DataSourceUpdateMode.OnPropertyChanged))
+        ' The length binds to the controller (base value, metres) rather than to the settings.
+        Me.dui_ring_marker_fixed_length.DataBindings.Add(New Binding(NameOf(DoubleUnitInput3.BaseValue), Me.m_options, NameOf(RingMarkerLineDisplaySettingsSectionController.FixedRingMarkerLength), True, DataSourceUpdateMode.OnPropertyChanged))
 
         'BoundVisible
         If Me._ring_marker_settings IsNot Nothing Then
-            Me.chk_show_ring_marker_lines.DataBindings.Add(New Binding(NameOf(CheckBox.Checked), _ring_marker_settings, NameOf(RingMarkerLineDisplaySettings.MarkerLinesVisible), True, DataSourceUpdateMode.OnPropertyChanged))
+            Me.chk_show_ring_marker_lines.DataBindings.Add(New Binding(NameOf(CheckBox.Checked), _ring_marker_settings, NameOf(RingMarkerLineDisplaySettings.ShowRingMarkerLines), True, DataSourceUpdateMode.OnPropertyChanged))
         End If
         Me.ls_surveyed.DataBindings.Clear()
         'BoundSurveyed

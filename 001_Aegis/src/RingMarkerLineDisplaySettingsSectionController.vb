@@ -19,6 +19,13 @@ Public Class RingMarkerLineDisplaySettingsSectionController
 
     Private DrawingSetting As RingMarkerLineDisplaySettings
 
+    ''' <summary>Mirrors the settings' fixed marker line length, both ways.</summary>
+    Public Sub New(settings As RingMarkerLineDisplaySettings)
+        DrawingSetting = settings
+        _FixedRingMarkerLength = settings.FixedRingMarkerLineLength
+        AddHandler DrawingSetting.PropertyChanged, AddressOf DrawingSetting_PropertyChanged
+    End Sub
+
     Private _FixedRingMarkerLength As Double
     '<summary>固定长度的圆环标识线长度[圆参数的截面高度一半]</summary>
     Public Property FixedRingMarkerLength As Double

@@ -74,7 +74,7 @@ Public Class RingMarkers
 
         ' Precedence follows the order of the checks, with later ones winning: surveyed beats
         ' edited, and selected beats both, but only when the flag is on.
-        If cr.EditState <> Ringset.EditStates.Unedited Then linestyle = DisplaySettings.EditedRingStyle.Clone
+        If cr.EditState <> RingEntity.EditStates.Unedited Then linestyle = DisplaySettings.EditedRingStyle.Clone
         If cr.ContainsSurveyedHoles Then linestyle = DisplaySettings.SurveyedRingStyle.Clone
 
         If DisplaySettings.isSelectedRingDisplayedDifferently AndAlso m_ActiveRing Is cr Then linestyle = DisplaySettings.SelectedRingStyle.Clone
@@ -139,7 +139,7 @@ Public Class RingMarkers
         bb = New AxisAlignedBoundingBoxF(localPoints)
       End If
 
-      If Not bb Is Nothing AndAlso Not AxisAlignedBoundingBoxF.isInfinity(bb) AndAlso Not AxisAlignedBoundingBoxF.isNaN(bb) Then
+      If Not bb Is Nothing AndAlso Not bb.isInfinity() AndAlso Not bb.isNaN() Then
         aabbf = bb
       End If
     End If

@@ -31,13 +31,13 @@ Public Class RingMeshResultsNode
         Get
             ' Only a ring result linked to an item reports NoStatus. Without one it reports
             ' LoadError.
-            Status = StatusTypes.LoadError
+            Status = StatusTypes.WarningStatus
             If m_rmr.AssociatedItem IsNot Nothing Then
                 Status = StatusTypes.NoStatus
                 Exit Property
             End If
 
-            Status = StatusTypes.LoadError
+            Status = StatusTypes.WarningStatus
         End Get
     End Property
 

@@ -43,6 +43,14 @@ Public Class RingNode
 
     Private m_AllowDelete As Boolean
 
+    ''' <summary>The node of the ring given, under its ring set's node.</summary>
+    Public Sub New(ringEntity As RingEntity)
+        MyBase.New(String.Empty, ringEntity.Ring, True)
+        m_RingEntity = ringEntity
+        m_AllowDelete = True
+        AddHandler ringEntity.PropertyChanged, AddressOf ApplyStatus_PropertyChanged
+    End Sub
+
     Public Overrides ReadOnly Property ReferenceObject As Object
         Get
             Return m_RingEntity
@@ -63,11 +71,11 @@ Public Class RingNode
             ' The all-locked test must run first because a fully locked ring would also pass the
             ' partial test and would never show as Locked.
             If m_RingEntity.AllHolesAreLocked Then
-                Return AbstractProjectTreeNode.StatusTypes.Locked
+                Return AbstractProjectTreeNode.StatusTypes.AllHolesLocked
             ElseIf m_RingEntity.ContainsLockedHoles Then
-                Return AbstractProjectTreeNode.StatusTypes.PartiallyLocked
+                Return AbstractProjectTreeNode.StatusTypes.ContainsLockedHoles
             Else
-                Return AbstractProjectTreeNode.StatusTypes.Undefined
+                Return AbstractProjectTreeNode.StatusTypes.NoStatus
             End If
         End Get
     End Property
@@ -149,9 +157,9 @@ Public Class RingNode
                 New ISupportsActions.Action(UI_Strings.str_Export, RingNode.EXPORT_RING_POINTS, False, Nothing, True, False),
                 New ISupportsActions.Action(UI_Strings.str_Export, RingNode.EXPORT_RING_OUTLINE_COMMAND, False, Nothing, True, False),
                 New ISupportsActions.Action(UI_Strings.str_Export, RingNode.EXPORT_BACKSIGHT_POINTS, False, Nothing, True, True),
-                New ISupportsActions.Action(If(m_RingEntity.AllHolesAreLocked, UI_Strings.str_Unlock, UI_Strings.str_Lock), If(m_RingEntity.AllHolesAreLocked, RingNode.UNLOCKRING_COMMAND, RingNode.LOCKRING_COMMAND), False, BitmapExtensions.GetMenuImage(If(m_RingEntity.AllHolesAreLocked, BitmapCache.security_unlock_gold_16x16, BitmapCache.security_lock_gold_16x16), IsParentEditable), Not ringIsFullyLocked AndAlso IsParentEditable, True),
+                New ISupportsActions.Action(If(m_RingEntity.AllHolesAreLocked, UI_Strings.str_Unlock, UI_Strings.str_Lock), If(m_RingEntity.AllHolesAreLocked, RingNode.UNLOCKRING_COMMAND, RingNode.LOCKRING_COMMAND), False, BitmapExtensions.GetMenuImage(If(m_RingEntity.AllHolesAreLocked, My.Resources.security_unlock_gold_16x16, My.Resources.security_lock_gold_16x16), IsParentEditable), Not ringIsFullyLocked AndAlso IsParentEditable, True),
                 New ISupportsActions.Action(RingNode.ISOSURFACE_COMMAND, RingNode.ISOSURFACE_COMMAND, False, BitmapExtensions.GetMenuImage(Nothing, IsParentEditable), IsParentEditable, False),
-                New ISupportsActions.Action(RingNode.PROPERTIES_COMMAND, RingNode.PROPERTIES_COMMAND, False, BitmapCache.info_16x16, True, False)
+                New ISupportsActions.Action(RingNode.PROPERTIES_COMMAND, RingNode.PROPERTIES_COMMAND, False, My.Resources.info_16x16, True, False)
             }
         End Get
     End Property
@@ -171,13 +179,13 @@ Public Class RingNode
         MyBase.OnSelectionChanged()
     End Sub
 
-    Public ReadOnly Property AllowTransparent As Boolean Implements ISupportsActions.AllowTransparent
+    Public ReadOnly Property AllowTransparent As Boolean
         Get
             Return False
         End Get
     End Property
 
-    Public ReadOnly Property AllowDelete As Boolean Implements ISupportsActions.AllowDelete
+    Public ReadOnly Property AllowDelete As Boolean
         Get
             ' Deletion needs both the node flag and an editable project.
             Return m_AllowDelete AndAlso IsParentEditable
@@ -189,12 +197,12 @@ Public Class RingNode
     ''' </summary>
     Private Sub ApplyStatus_PropertyChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
         Select Case e.PropertyName
-            Case NameOf(m_RingEntity.Id), NameOf(m_RingEntity.Visible), NameOf(m_RingEntity.HoleGroupColour), NameOf(m_RingEntity.DisplayDepth), NameOf(m_RingEntity.HoleCollarDiameter), NameOf(m_RingEntity.ColorValue), NameOf(m_RingEntity.MarkerColor)
+            Case NameOf(m_RingEntity.Id), NameOf(m_RingEntity.Visible), "HoleGroupColour", "DisplayDepth", "HoleCollarDiameter", "ColorValue", "MarkerColor"
                 Update()
-            Case NameOf(m_RingEntity.Comment)
+            Case "Comment"
                 Update()
 
-            Case NameOf(m_RingEntity.MarkerStyle)
+            Case "MarkerStyle"
                 Update()
         End Select
     End Sub

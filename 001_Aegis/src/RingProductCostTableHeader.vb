@@ -47,7 +47,7 @@ Public Class RingProductCostTableHeader
             s = _headerText
         Else
             Select Case Value
-                Case 0 : s = My.Resources.Resources.str_Blank
+                Case 0 : s = My.Resources.UI_Strings.str_Blank
                 ' Every non-blank field gets the same generic cost item label, not the name of the
                 ' chosen field.
                 Case Else
@@ -209,7 +209,7 @@ Public Class RingProductCostTableHeader
     ''' </summary>
     <TypeConverter(GetType(LocalizableEnumDescriptionTypeConverter))>
     Public Enum TableField
-        <LocalizableDescription(NameOf(My.Resources.Resources.str_Blank))> Blank = 0
+        <LocalizableDescription(NameOf(My.Resources.UI_Strings.str_Blank))> Blank = 0
         <LocalizableDescription(NameOf(My.Resources.UI_Strings.str_Group))> CostObjectGroup = 1
         <LocalizableDescription(NameOf(My.Resources.UI_Strings.str_Name1))> CostObjectName = 2
         <LocalizableDescription(NameOf(My.Resources.UI_Strings.str_Quantity))> CostObjectQuantity = 3

@@ -310,7 +310,8 @@ Partial Public Class RingSet
                             End If
 
                             If (.ReadBoolean() = True) Then
-                                re.VolumeMeshEvaluationResults_DEPRECATED = New MeshEvaluationResults(stream)
+                                re.VolumeMeshEvaluationResults_DEPRECATED = New MeshEvaluationResults()
+                                re.VolumeMeshEvaluationResults_DEPRECATED.Read(stream)
                             End If
                         End If
 
@@ -359,7 +360,7 @@ Partial Public Class RingSet
                 End If
 
                 If (.ReadBoolean() = True) Then
-                    Me._drillRig = New DrillRig(stream)
+                    Me._drillRig = Project.ReadCoreEntity(Of DrillRig)(stream)
                 End If
 
                 ' Versions up to 5 carried an older report layout, and all of it is skipped. It
@@ -474,7 +475,8 @@ Partial Public Class RingSet
                     If (.ReadBoolean()) Then
                         _SurveyedHoleData = New List(Of SurveyedHoleData)()
                         For i As Integer = 0 To .ReadInt32() - 1
-                            Dim holeData As SurveyedHoleData = New SurveyedHoleData(stream)
+                            Dim holeData As New SurveyedHoleData()
+                            holeData.Read(stream)
                             _SurveyedHoleData.Add(holeData)
                         Next
                     End If

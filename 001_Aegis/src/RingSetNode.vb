@@ -92,6 +92,19 @@ Public Class RingSetNode
         EXPORT_RING_SET_BACKSIGHT_POINTS = My.Resources.UI_Strings.str_Export_Backsight_Points_to_File
     End Sub
 
+    ''' <summary>
+    ''' The node of a ring set: its reference line, drill, rings and reports as children, rebuilt
+    ''' when rings come or go; its report nodes follow the ring set's reports.
+    ''' </summary>
+    Public Sub New(ringSet As RingSet, project As Project)
+        _ringSet = ringSet
+        _project = project
+        AddChildren()
+        AddHandler _ringSet.PropertyChanged, AddressOf RingSet_PropertyChanged
+        AddHandler _ringSet.BinaryReports.CollectionChanged, AddressOf RingSet_ReportsChanged
+        AddHandler _ringSet.RingEntities.CollectionChanged, AddressOf BinaryReports_CollectionChanged
+    End Sub
+
     Private Sub AddChildren()
         Dim ringsNode As RingCollectionTreeNode
 
@@ -269,7 +282,7 @@ Public Class RingSetNode
             If _project Is Nothing Then Return False
 
             ' A ring set whose Source is None cannot be deleted, even outside read-only mode.
-            If RingSet.Source = RingSet.SourceTypes.None Then Return False
+            If RingSet.Source = RingSet.SourceType.None Then Return False
 
             Return AllowMenuEnable
         End Get
@@ -309,11 +322,11 @@ Public Class RingSetNode
         Get
             If RingSet.AllHolesAreLocked Then
                 'Has to be checked first, because a locked ring set is generally considered non active and gray
-                Return AbstractProjectTreeNode.StatusTypes.Locked
+                Return AbstractProjectTreeNode.StatusTypes.AllHolesLocked
             ElseIf RingSet.ContainsLockedHoles Then
-                Return AbstractProjectTreeNode.StatusTypes.Mixed
+                Return AbstractProjectTreeNode.StatusTypes.ContainsLockedHoles
             Else
-                Return AbstractProjectTreeNode.StatusTypes.None
+                Return AbstractProjectTreeNode.StatusTypes.NoStatus
             End If
         End Get
     End Property

@@ -40,6 +40,13 @@ Public Class RingSetReferenceLineNode
     End Property
 
 
+    ''' <summary>The node of a ring set's reference line.</summary>
+    Public Sub New(path As AegisPath, project As Project, ringSet As RingSet)
+        _project = project
+        _ringSet = ringSet
+        Me.Path = path
+    End Sub
+
     Private Sub OnPathChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs)
         ' Only a property named ID triggers a redraw.
         If e.PropertyName = NameOf(AegisMesh.ID) Then
@@ -73,10 +80,7 @@ Public Class RingSetReferenceLineNode
     ''' ring set's reference line.
     ''' </summary>
     Public Sub Flip()
-        Dim reversedPath As New AegisPath(New List(Of UUBase.Common.Math.Geometry.Point3)(_path.points.Reverse))
-        reversedPath.color = _path.color
-        reversedPath.Id = _path.Id
-        reversedPath.SourceFile = _path.SourceFile
+        Dim reversedPath As New AegisPath(New List(Of UUBase.Common.Math.Geometry.Point3)(Enumerable.Reverse(_path.points)), _path.color, _path.Id, _path.SourceFile)
         reversedPath.GroupName = _path.GroupName
         Me.RingSet.ReferenceLine = reversedPath
     End Sub
@@ -145,7 +149,7 @@ Public Class RingSetReferenceLineNode
 
     Public Overrides ReadOnly Property Status As ProjectTree.NodeClass.AbstractProjectTreeNode.StatusTypes
         Get
-            Return StatusTypes.Normal
+            Return StatusTypes.NoStatus
         End Get
     End Property
 

@@ -66,6 +66,10 @@ End Class
 Public Class RingTableItem
     Inherits CustomTableWithTotalsItem
 
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
 
     Private _columnSortOrder As RingSortOrderOptions
 

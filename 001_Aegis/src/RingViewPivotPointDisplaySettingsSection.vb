@@ -1,38 +1,45 @@
 Public Class RingViewPivotPointDisplaySettingsSection
+
+    ''' <summary>The page of the ring view's pivot points: markers, collar-pivot lines and automatic names.</summary>
+    Public Sub New(global_settings As GlobalSettings, settings As RingViewPivotPointDisplaySettings)
+        MyBase.New(global_settings, settings)
+        InitializeComponent()
+        AddBindings()
+    End Sub
     Private Sub AddBindings()
         ' Each control's bindings are cleared first, so a second call does not bind the same
         ' property twice, which would throw.
         chkShowPivotPoint.DataBindings.Clear()
-        chkShowPivotPoint.DataBindings.Add(New Binding(NameOf(chkShowPivotPoint.Checked), _settings, (NameOf(RingViewPivotPointDisplaySettings.ShowPivotPoint)), True, DataSourceUpdateMode.OnPropertyChanged))
+        chkShowPivotPoint.DataBindings.Add(New Binding(NameOf(chkShowPivotPoint.Checked), _settings, (NameOf(RingViewPivotPointDisplaySettings.ShowPivotPoints)), True, DataSourceUpdateMode.OnPropertyChanged))
 
         chkShowHoleCollarPivotLine.DataBindings.Clear()
-        chkShowHoleCollarPivotLine.DataBindings.Add(New Binding(NameOf(chkShowHoleCollarPivotLine.Checked), _settings, (NameOf(RingViewPivotPointDisplaySettings.ShowHoleCollarPivotLine)), True, DataSourceUpdateMode.OnPropertyChanged))
+        chkShowHoleCollarPivotLine.DataBindings.Add(New Binding(NameOf(chkShowHoleCollarPivotLine.Checked), _settings, (NameOf(RingViewPivotPointDisplaySettings.ShowHoleCollarPivotLines)), True, DataSourceUpdateMode.OnPropertyChanged))
 
         lspLineStyle.DataBindings.Clear()
-        lspLineStyle.DataBindings.Add(New Binding(NameOf(lspLineStyle.SelectedColor), _settings, (NameOf(RingViewPivotPointDisplaySettings.HolePivotLineColor)), True, DataSourceUpdateMode.OnPropertyChanged))
+        lspLineStyle.DataBindings.Add(New Binding(NameOf(lspLineStyle.SelectedLineStyle), _settings, (NameOf(RingViewPivotPointDisplaySettings.HoleCollarPivotLineStyle)), True, DataSourceUpdateMode.OnPropertyChanged))
         ' Formatting is off because Enabled takes the Boolean ShowHoleCollarPivotLine as it is.
-        lspLineStyle.DataBindings.Add(New Binding(NameOf(lspLineStyle.Enabled), _settings, (NameOf(RingViewPivotPointDisplaySettings.ShowHoleCollarPivotLine)), False, DataSourceUpdateMode.OnPropertyChanged))
+        lspLineStyle.DataBindings.Add(New Binding(NameOf(lspLineStyle.Enabled), _settings, (NameOf(RingViewPivotPointDisplaySettings.ShowHoleCollarPivotLines)), False, DataSourceUpdateMode.OnPropertyChanged))
 
         chkShowPivotName.DataBindings.Clear()
-        chkShowPivotName.DataBindings.Add(New Binding(NameOf(chkShowPivotName.Checked), _settings, (NameOf(PivotPointDisplaySettings.ShowPivotName)), True, DataSourceUpdateMode.OnPropertyChanged))
+        chkShowPivotName.DataBindings.Add(New Binding(NameOf(chkShowPivotName.Checked), _settings, (NameOf(PivotPointDisplaySettings.ShowPivotAutomaticName)), True, DataSourceUpdateMode.OnPropertyChanged))
 
         cmbNameSequence.EnumerationType = GetType(RingViewPivotPointDisplaySettings.PivotNameSequence)
         cmbNameSequence.DataBindings.Clear()
-        cmbNameSequence.DataBindings.Add(New Binding(NameOf(cmbNameSequence.Enabled), _settings, (NameOf(PivotPointDisplaySettings.ShowPivotName)), True, DataSourceUpdateMode.OnPropertyChanged))
+        cmbNameSequence.DataBindings.Add(New Binding(NameOf(cmbNameSequence.Enabled), _settings, (NameOf(PivotPointDisplaySettings.ShowPivotAutomaticName)), True, DataSourceUpdateMode.OnPropertyChanged))
         ' Throws InvalidCastException if _settings is not a RingViewPivotPointDisplaySettings.
-        Dim ringViewPivotPointDisplaySettings = CType(_settings, RingViewPivotPointDisplaySettings)
+        Dim pivotSettings = CType(_settings, RingViewPivotPointDisplaySettings)
 
         ' The sequence is copied into the combo once. A later change to PivotAutomaticNameSequence
         ' elsewhere does not refresh it.
-        cmbNameSequence.SelectedEnumValue = ringViewPivotPointDisplaySettings.PivotAutomaticNameSequence
+        cmbNameSequence.SelectedEnumValue = pivotSettings.PivotAutomaticNameSequence
 
         chkReverseSequence.DataBindings.Clear()
-        chkReverseSequence.DataBindings.Add(New Binding(NameOf(chkReverseSequence.Enabled), _settings, (NameOf(PivotPointDisplaySettings.ShowPivotName)), True, DataSourceUpdateMode.OnPropertyChanged))
-        chkReverseSequence.DataBindings.Add(New Binding(NameOf(chkReverseSequence.Checked), _settings, (NameOf(RingViewPivotPointDisplaySettings.ReversePivotNameSequence)), True, DataSourceUpdateMode.OnPropertyChanged))
+        chkReverseSequence.DataBindings.Add(New Binding(NameOf(chkReverseSequence.Enabled), _settings, (NameOf(PivotPointDisplaySettings.ShowPivotAutomaticName)), True, DataSourceUpdateMode.OnPropertyChanged))
+        chkReverseSequence.DataBindings.Add(New Binding(NameOf(chkReverseSequence.Checked), _settings, (NameOf(RingViewPivotPointDisplaySettings.PivotAutomaticNameSequenceReverse)), True, DataSourceUpdateMode.OnPropertyChanged))
 
-        PivotNameFormatGrid1.InitializaDataSource(ringViewPivotPointDisplaySettings)
+        PivotNameFormatGrid1.InitializaDataSource(pivotSettings)
         PivotNameFormatGrid1.DataBindings.Clear()
-        PivotNameFormatGrid1.DataBindings.Add(New Binding(NameOf(PivotNameFormatGrid1.Enabled), _settings, (NameOf(PivotPointDisplaySettings.ShowPivotName)), True, DataSourceUpdateMode.OnPropertyChanged))
+        PivotNameFormatGrid1.DataBindings.Add(New Binding(NameOf(PivotNameFormatGrid1.Enabled), _settings, (NameOf(PivotPointDisplaySettings.ShowPivotAutomaticName)), True, DataSourceUpdateMode.OnPropertyChanged))
 
         ' Tag ties the tree node to its tab.
         PivotPointsNode.Tag = SuperTabItem1

@@ -199,7 +199,7 @@ Partial Class RingViewRemoteDrillingDisplaySettingsSection
         resources.ApplyResources(Me.grid_boundaries, "grid_boundaries")
         Me.grid_boundaries.Name = "grid_boundaries"
         Me.grid_boundaries.TabSelection = CType(2, DevComponents.DotNetBar.SuperGrid.TabSelection)
-        Me.grid_boundaries.Units = CalteNor.AwesomeGridEnumerations.GridUnits.Centimeter
+        Me.grid_boundaries.Units = CalteNor.AwesomeGridEnumerations.GridUnits.Metric
         '
         'LabelX1
         '

@@ -20,6 +20,15 @@ Partial Public Class RingViewRemoteDrillingDisplaySettingsSection
     Private _ColumnOutlineStyle As DevComponents.DotNetBar.SuperGrid.GridColumn
     Private _ColumnUseMeshColor As DevComponents.DotNetBar.SuperGrid.GridColumn
 
+    ''' <summary>The page of the ring view's remote-drilling overlay: boundaries, markers and their styles.</summary>
+    Public Sub New(global_settings As GlobalSettings, settings As RingViewRemoteDrillingDisplaySettings)
+        MyBase.New(global_settings, settings)
+        InitializeComponent()
+        _PrimingDisplaySettings = settings
+        AddHandler _PrimingDisplaySettings.PropertyChanged, AddressOf _PrimingDisplaySettings_PropertyChanged
+        Setup()
+    End Sub
+
     Private Sub Setup()
         ' Clearing first matters because WinForms refuses a second binding on the same property,
         ' so calling Setup again would throw.
@@ -27,21 +36,21 @@ Partial Public Class RingViewRemoteDrillingDisplaySettingsSection
         ' OnPropertyChanged writes each change into the settings at once, not only when the
         ' control loses focus.
         Me.chk_show_boundaries.DataBindings.Add(
-        New Binding(NameOf(CheckBox.Checked), Me._PrimingDisplaySettings, NameOf(Me._PrimingDisplaySettings.DrillingBoundary_Visible), True, DataSourceUpdateMode.OnPropertyChanged))
+        New Binding(NameOf(CheckBox.Checked), Me._PrimingDisplaySettings, NameOf(Me._PrimingDisplaySettings.ShowBoundaries), True, DataSourceUpdateMode.OnPropertyChanged))
 
         Me.chk_show_markers.DataBindings.Clear()
         Me.chk_show_markers.DataBindings.Add(
-        New Binding(NameOf(CheckBox.Checked), Me._PrimingDisplaySettings, NameOf(Me._PrimingDisplaySettings.DrillingAxis_Visible), True, DataSourceUpdateMode.OnPropertyChanged))
+        New Binding(NameOf(CheckBox.Checked), Me._PrimingDisplaySettings, NameOf(Me._PrimingDisplaySettings.ShowMarkers), True, DataSourceUpdateMode.OnPropertyChanged))
 
         Me.ii_marker_size.DataBindings.Clear()
         ' The designer limits this input to 0 through 20, so the control only passes half-sizes in
         ' that range to the settings.
         Me.ii_marker_size.DataBindings.Add(
-        New Binding(NameOf(IntegerInput.Value), Me._PrimingDisplaySettings, NameOf(Me._PrimingDisplaySettings.Marker_HalfSize), True, DataSourceUpdateMode.OnPropertyChanged))
+        New Binding(NameOf(IntegerInput.Value), Me._PrimingDisplaySettings, NameOf(Me._PrimingDisplaySettings.MarkerSize), True, DataSourceUpdateMode.OnPropertyChanged))
 
         Me.ls_marker_style.DataBindings.Clear()
         Me.ls_marker_style.DataBindings.Add(
-                New Binding(NameOf(CustomLineStylePickerButton.SelectedLineStyle), Me._PrimingDisplaySettings, NameOf(Me._PrimingDisplaySettings.Marker_LineStyle), True, DataSourceUpdateMode.OnPropertyChanged))
+                New Binding(NameOf(CustomLineStylePickerButton.SelectedLineStyle), Me._PrimingDisplaySettings, NameOf(Me._PrimingDisplaySettings.MarkerLineStyle), True, DataSourceUpdateMode.OnPropertyChanged))
 
         ' SetupSuperGrid reads DrillingBoundaries from the settings, so _PrimingDisplaySettings
         ' must be assigned before Setup runs.
@@ -97,19 +106,19 @@ Partial Public Class RingViewRemoteDrillingDisplaySettingsSection
         ' breaks the build instead of leaving a blank column.
         Me._ColumnShow = New DevComponents.DotNetBar.SuperGrid.GridColumn(My.Resources.UI_Strings.str_Show1) With
                         {
-                        .DataPropertyName = NameOf(PrimingBoundaryData.Marker_Visible),
+                        .DataPropertyName = NameOf(RemoteDrillingBoundaryDisplaySettings.Visible),
                         .EditorType = GetType(DevComponents.DotNetBar.SuperGrid.GridCheckBoxXEditControl),
                         .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill,
                         .FillWeight = 100
                         }
         Me._ColumnWireframe = New DevComponents.DotNetBar.SuperGrid.GridColumn(My.Resources.UI_Strings.str_Wireframe) With
                         {
-                           .DataPropertyName = NameOf(PrimingBoundaryData.BoundaryAsString),
+                           .DataPropertyName = NameOf(RemoteDrillingBoundaryDisplaySettings.MeshClassName),
                            .ReadOnly = True
                         }
         Me._ColumnOutlineStyle = New DevComponents.DotNetBar.SuperGrid.GridColumn(My.Resources.UI_Strings.str_Outline_Style) With
                           {
-                            .DataPropertyName = NameOf(PrimingBoundaryData.LineStyle),
+                            .DataPropertyName = NameOf(RemoteDrillingBoundaryDisplaySettings.OutlineStyle),
                             .EditorType = GetType(DevComponents.DotNetBar.SuperGrid.GridSubControlEditControl),
                             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.AllCells
                             }
@@ -118,7 +127,7 @@ Partial Public Class RingViewRemoteDrillingDisplaySettingsSection
         ' equally.
         Me._ColumnUseMeshColor = New DevComponents.DotNetBar.SuperGrid.GridColumn(My.Resources.UI_Strings.str_Use_Mesh_Color) With
                         {
-                           .DataPropertyName = NameOf(PrimingBoundaryData.UseMeshColor),
+                           .DataPropertyName = NameOf(RemoteDrillingBoundaryDisplaySettings.UseMeshColor),
                            .EditorType = GetType(DevComponents.DotNetBar.SuperGrid.GridCheckBoxXEditControl),
                            .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill,
                            .FillWeight = 100
@@ -148,7 +157,7 @@ Partial Public Class RingViewRemoteDrillingDisplaySettingsSection
     Private Sub _PrimingDisplaySettings_PropertyChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
 
         Select Case e.PropertyName
-            Case NameOf(DisplaySettings_Base.DrillingBoundary_OutlineStyle)
+            Case NameOf(RemoteDrillingBoundaryDisplaySettings.OutlineStyle)
         End Select
     End Sub
 End Class

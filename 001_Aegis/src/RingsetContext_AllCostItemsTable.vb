@@ -249,10 +249,10 @@ Public Class RingsetContext_AllCostItemsTable
 
 
     Private Sub WriteVersion(ByVal writer As BinaryWriter, ByVal saveAsReleaseVersion As Global.calmeZo.Aegis.Base.Version)
-        ' Release v71 is written as item version 1, which has no flag or child block. Releases 76
+        ' Release Aegis_2021_2 is written as item version 1, which has no flag or child block. Releases 76
         ' and later get the current version. Any other release throws, so saving to it fails.
         Select Case saveAsReleaseVersion
-            Case Global.calmeZo.Aegis.Base.Version.v71
+            Case Global.calmeZo.Aegis.Base.Version.Aegis_2021_2
                 writer.Write(1)
             Case Else
                 If saveAsReleaseVersion >= 76 Then

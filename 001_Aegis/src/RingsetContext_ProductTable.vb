@@ -202,9 +202,9 @@ Partial Public Class RingsetContext_ProductTable
         WriteVersion(binaryWriter, saveAsReleaseVersion)
         binaryWriter.Write(CInt(Me._productType))
         binaryWriter.Write(CInt(Me._displayedUnit))
-        ' Only GOLD or later writes format 2, which is the only format the reader expects the flag
-        ' and child data in; BETA output stops after the units value.
-        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.GOLD Then
+        ' Only Aegis_2021_3 or later writes format 2, which is the only format the reader expects the flag
+        ' and child data in; Aegis_2021_2 output stops after the units value.
+        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             binaryWriter.Write(True)
             WriteFromChild(outputStream, saveAsReleaseVersion)
         End If
@@ -212,14 +212,14 @@ Partial Public Class RingsetContext_ProductTable
     End Sub
 
     ''' <summary>
-    ''' BETA maps to format 1 and GOLD or later to _CURRENT_VERSION; any other release throws, so it
+    ''' Aegis_2021_2 maps to format 1 and Aegis_2021_3 or later to _CURRENT_VERSION; any other release throws, so it
     ''' cannot be saved.
     ''' </summary>
     Private Sub WriteVersion(ByVal writer As IO.BinaryWriter, ByVal saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
         Select Case saveAsReleaseVersion
-            Case calmeZo.Aegis.Base.Version.BETA
+            Case calmeZo.Aegis.Base.Version.Aegis_2021_2
                 writer.Write(1)
-            Case >= calmeZo.Aegis.Base.Version.GOLD
+            Case >= calmeZo.Aegis.Base.Version.Aegis_2021_3
                 writer.Write(Me._CURRENT_VERSION)
             Case Else
                 Throw New VersionToWriteNotSupportedException(Me)

@@ -259,7 +259,7 @@ Partial Public Class RingsetContext_RingCostItemsTable
         ' Read before the child data, so the unit setting is restored without raising a property
         ' change.
         _displayedUnit = CType(binaryReader.ReadInt32, CostModelTableItemHelper.DisplayedUnitType)
-        ' Stored version 1 (Rc5_1) ends after the displayed unit, with no child flag or child
+        ' Stored version 1 (Aegis_2021_2) ends after the displayed unit, with no child flag or child
         ' data.
         If projectContextTableVersion >= 2 Then
             'version 1 didn't even write a null _Item true/false
@@ -283,8 +283,8 @@ Partial Public Class RingsetContext_RingCostItemsTable
         Dim binaryWriter As New BinaryWriter(outputStream)
         WriteVersion(binaryWriter, saveAsReleaseVersion)
         binaryWriter.Write(CInt(_displayedUnit))
-        ' From Rc9_2 on, the flag is always True, so the reader always goes on to ReadFromChild.
-        If saveAsReleaseVersion >= Version.Rc9_2 Then
+        ' From Aegis_2021_3 on, the flag is always True, so the reader always goes on to ReadFromChild.
+        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             'version 1 didn't even write a false for null _item
             binaryWriter.Write(True)
             WriteFromChild(outputStream, saveAsReleaseVersion)
@@ -293,12 +293,12 @@ Partial Public Class RingsetContext_RingCostItemsTable
     End Sub
 
     Private Sub WriteVersion(ByVal writer As BinaryWriter, ByVal saveAsReleaseVersion As Version)
-        ' Only Rc5_1 and releases from Rc9_2 on can be written; any other target release throws
+        ' Only Aegis_2021_2 and releases from Aegis_2021_3 on can be written; any other target release throws
         ' before any table data is written.
-        If saveAsReleaseVersion = Version.Rc5_1 Then
+        If saveAsReleaseVersion = calmeZo.Aegis.Base.Version.Aegis_2021_2 Then
             'version 1 was actually specific to 5.1, instead of 5.2, don't increment
             writer.Write(1)
-        ElseIf saveAsReleaseVersion >= Version.Rc9_2 Then
+        ElseIf saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             writer.Write(_CURRENT_VERSION)
         Else
             Throw New VersionToWriteNotSupportedException(Me)

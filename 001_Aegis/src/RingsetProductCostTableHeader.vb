@@ -62,7 +62,7 @@ Public Class RingsetProductCostTableHeader
         ' product quantities title.
         If String.IsNullOrEmpty(_headerText) Then
             If Value = 0 Then
-                Return My.Resources.str_Product_Quantities_Table
+                Return My.Resources.UI_Strings.str_Product_Quantities_Table
             End If
         End If
 
@@ -156,32 +156,32 @@ Public Class RingsetProductCostTableHeader
 
         Select Case val
             Case RingsetProductCostTableHeader.TableField.CostObjectGroup
-                Return My.Resources.str_Group
+                Return My.Resources.UI_Strings.str_Group
             Case RingsetProductCostTableHeader.TableField.CostObjectName
-                Return My.Resources.str_Name1
+                Return My.Resources.UI_Strings.str_Name1
             Case RingsetProductCostTableHeader.TableField.CostObjectQuantity
-                Return My.Resources.str_Quantity
+                Return My.Resources.UI_Strings.str_Quantity
             Case RingsetProductCostTableHeader.TableField.CostObjectUnit
-                Return My.Resources.str_Unit
+                Return My.Resources.UI_Strings.str_Unit
             Case RingsetProductCostTableHeader.TableField.CostObjectUnitCost
-                Return My.Resources.str_Cost1
+                Return My.Resources.UI_Strings.str_Cost1
             Case RingsetProductCostTableHeader.TableField.CostObjectTotal
-                Return My.Resources.str_Total
+                Return My.Resources.UI_Strings.str_Total
             Case RingsetProductCostTableHeader.TableField.Blank
                 Return String.Empty
 
             Case RingsetProductCostTableHeader.TableField.Blast
-                Return My.Resources.str_Blast
+                Return My.Resources.UI_Strings.str_Blast
             Case RingsetProductCostTableHeader.TableField.Charge
-                Return My.Resources.str_Charge4
+                Return My.Resources.UI_Strings.str_Charge4
             Case RingsetProductCostTableHeader.TableField.Hole
-                Return My.Resources.str_Hole
+                Return My.Resources.UI_Strings.str_Hole
             Case RingsetProductCostTableHeader.TableField.PrimingPoint
-                Return My.Resources.str_Priming_Point4
+                Return My.Resources.UI_Strings.str_Priming_Point4
             Case RingsetProductCostTableHeader.TableField.Ring
-                Return My.Resources.str_Ring
+                Return My.Resources.UI_Strings.str_Ring
             Case RingsetProductCostTableHeader.TableField.Slot
-                Return My.Resources.str_Slot
+                Return My.Resources.UI_Strings.str_Slot
         End Select
         ' Reached for values with no case above.
         Return String.Empty

@@ -10,6 +10,16 @@ Imports UUBase.Extensions
 Public Class RockListItemObject
     Implements INotifyPropertyChanged
 
+    ''' <summary>The row of the rock given.</summary>
+    Public Sub New(rock As Rock)
+        _Rock = rock
+    End Sub
+
+    ''' <summary>The empty row, showing the name given.</summary>
+    Public Sub New(emptyRockName As String)
+        _emptyRockName = emptyRockName
+    End Sub
+
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
     Public Sub OnPropertyChanged(ByVal str As String)

@@ -67,8 +67,8 @@ Public Class SVGMarkerGrid
 
             'setting up the shape name
             NameColumn = New GridColumn(My.Resources.UI_Strings.str_Explosive) With {
-                .DataPropertyName = NameOf(SVGIconMapping.Name),
-                .Name = NameOf(SVGIconMapping.Name),
+                .DataPropertyName = NameOf(SVGMarkerGridController.GridMappingWrapper.Name),
+                .Name = NameOf(SVGMarkerGridController.GridMappingWrapper.Name),
                 .HeaderText = My.Resources.UI_Strings.str_Explosive_Name,
                 .AutoSizeMode = ColumnAutoSizeMode.ColumnHeader,
                 .ReadOnly = False,
@@ -98,7 +98,7 @@ Public Class SVGMarkerGrid
 
         'adds a default to the mappings
 
-        Controller.DataList.Add(New SVGMarkerGridController.GridMappingWrapper(New SVGIconMapping(String.Empty, Controller.DefaultMapping.Icon)))
+        Controller.DataList.Add(New SVGMarkerGridController.GridMappingWrapper(New SVGIconMapping() With {.ItemID = String.Empty, .Icon = Controller.DefaultMapping.Icon}))
     End Sub
     Private Sub btn_removeRow_Click(sender As Object, e As EventArgs) Handles btn_removeRow.Click
         ' Rows are gathered first and removed in one call, so SelectedRows is not changed while it
@@ -133,7 +133,7 @@ Public Class SVGMarkerGrid
         For Each exp In form.SelectedExplosives
 
             ' New mappings start with the default mapping's icon.
-            listOfItems.Add(New SVGMarkerGridController.GridMappingWrapper(New SVGIconMapping(exp.Name, Controller.DefaultMapping.Icon)))
+            listOfItems.Add(New SVGMarkerGridController.GridMappingWrapper(New SVGIconMapping() With {.ItemID = exp.Name, .Icon = Controller.DefaultMapping.Icon}))
 
         Next
 
@@ -146,7 +146,7 @@ Public Class SVGMarkerGrid
         If e.PropertyName = NameOf(Controller.DataList) Then
             ' Rebinds the grid whenever the controller replaces DataList.
             Me.SuperGridControl1.PrimaryGrid.DataSource = Controller.DataList
-        ElseIf e.PropertyName = NameOf(Controller._AllMapping) Then
+        ElseIf e.PropertyName = NameOf(Controller.IconSet) Then
             ' Rebuilds the gallery editor arguments so the icon picker offers the current icon
             ' set.
             IconColumn.EditorParams = {New EditControlSVGGalleryButton.SVGGalleryButtonInputArguments(Controller.IconSet, ProjectConstants.SVGIconsPath)}
@@ -216,7 +216,7 @@ Public Class SVGMarkerGrid
             row.RowStyles.Default.RowHeaderStyle.InfoRowImage = If(Not String.IsNullOrEmpty(text), My.Resources.error_red_small_16x16, Nothing)
             ' New Drawing.Color() is Color.Empty, which clears the warning background back to the
             ' grid's default.
-            row.Cells(NameOf(SVGIconMapping.Name)).CellStyles.Default.Background.Color1 = If(String.IsNullOrEmpty(text), New Drawing.Color(), WarningColor)
+            row.Cells(NameOf(SVGMarkerGridController.GridMappingWrapper.Name)).CellStyles.Default.Background.Color1 = If(String.IsNullOrEmpty(text), New Drawing.Color(), WarningColor)
 
 
         Next

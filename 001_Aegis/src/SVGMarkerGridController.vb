@@ -14,6 +14,11 @@ Public Class SVGMarkerGridController
 
         Private _mapping As SVGIconMapping
 
+        ''' <summary>The grid row of the mapping given.</summary>
+        Public Sub New(mapping As SVGIconMapping)
+            _mapping = mapping
+        End Sub
+
         Public Const PI_ICON = "Icon"
         Public ReadOnly Property IconMapping As SVGIconMapping
             Get

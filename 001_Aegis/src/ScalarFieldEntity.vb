@@ -33,6 +33,30 @@ Partial Public Class ScalarFieldEntity
         Me.New(origin, u, v, w, uRes, vRes, wRes, data, False, Nothing, units)
     End Sub
 
+    ''' <summary>A field on the grid given, with its boolean grid (layout chosen by hasBooleanGrid) or Nothing.</summary>
+    Public Sub New(origin As Point3, u As Vector3, v As Vector3, w As Vector3, uRes As Integer, vRes As Integer, wRes As Integer, data As Single(), hasBooleanGrid As Boolean, booleanGrid As Byte(), units As UnitConverter)
+        pOrigin = origin
+        pU = u
+        pV = v
+        pW = w
+        pURes = uRes
+        pVRes = vRes
+        pWRes = wRes
+        pData = data
+        Me.hasBooleanGrid = hasBooleanGrid
+        pBooleanGrid = booleanGrid
+        pUnits = units
+        pMaxValue = Single.NaN
+        pMaxBoundaryValue = Single.NaN
+    End Sub
+
+    ''' <summary>A field read back from a stream, as WriteToStream wrote it.</summary>
+    Public Sub New(inputStream As Stream)
+        pMaxValue = Single.NaN
+        pMaxBoundaryValue = Single.NaN
+        ReadFromStream(inputStream)
+    End Sub
+
 #Region "Properties"
     Public Const WHITE_VALUE_PROPERTY_IDENTIFIER As String = "WhiteValue"
     Private pWhiteValue As Single
@@ -189,7 +213,7 @@ Partial Public Class ScalarFieldEntity
                 pMaxBoundaryValue = Single.NegativeInfinity
 
                 ' Bottom and top faces
-                For j = 0 To pVRes - 1
+                For j As Integer = 0 To pVRes - 1
                     For i = 0 To pURes - 1
                         Dim res As Single = pData(i + j * pURes)
                         If Not Single.IsNaN(res) Then
@@ -203,7 +227,7 @@ Partial Public Class ScalarFieldEntity
                 Next
 
                 ' Front and back faces
-                For k = 1 To pWRes - 2
+                For k As Integer = 1 To pWRes - 2
                     For i = 0 To pURes - 1
                         Dim res As Single = pData(i + k * pURes * pVRes)
                         If Not Single.IsNaN(res) Then
@@ -217,8 +241,8 @@ Partial Public Class ScalarFieldEntity
                 Next
 
                 ' Left and right faces
-                For k = 1 To pWRes - 2
-                    For j = 1 To pVRes - 2
+                For k As Integer = 1 To pWRes - 2
+                    For j As Integer = 1 To pVRes - 2
                         Dim res As Single = pData(j * pURes + k * pURes * pVRes)
                         If Not Single.IsNaN(res) Then
                             pMaxBoundaryValue = Math.Max(pMaxBoundaryValue, res)
@@ -315,7 +339,7 @@ Partial Public Class ScalarFieldEntity
 
         ' Section points are expressed in the plane's X/Z frame, and only x and z of the bounding
         ' box are used.
-        Dim bb = sectionPoints.transform(plane.getXZTransform()).boundingBox
+        Dim bb = sectionPoints.Select(Function(p) p.transform(plane.getXZTransform())).boundingBox
 
         Dim minX As Double = bb.Item1.x
         Dim sizeX As Double = bb.Item2.x - minX
@@ -364,7 +388,7 @@ Partial Public Class ScalarFieldEntity
 
             If highQuality Then
 
-                For j = 0 To pixelHeight - 1
+                For j As Integer = 0 To pixelHeight - 1
                     ' Samples sit at pixel centres here, half a pixel in from the bounding box. o
                     ' is the first sample of row j, in grid coordinates.
                     Dim o = New Point3(minX + sizeX / pixelWidth / 2.0, 0, minZ + j * sizeZ / pixelHeight + sizeZ / pixelHeight / 2.0).transform(reverseTransformation).transform(inverseTransformation)
@@ -549,7 +573,7 @@ Partial Public Class ScalarFieldEntity
 
             If highQuality Then
 
-                For j = 0 To pixelHeight - 1
+                For j As Integer = 0 To pixelHeight - 1
                     Dim o = New Point3(minX, 0, minZ + j * sizeZ / (pixelHeight - 1)).transform(reverseTransformation).transform(inverseTransformation)
                     Dim v = sizeX / (pixelWidth - 1) * Vector3.East.transform(reverseTransformation).transform(inverseTransformation)
                     For i = 0 To pixelWidth - 1
@@ -681,11 +705,11 @@ Partial Public Class ScalarFieldEntity
         Dim dataIndex As Integer = 0
 
         ' Cancellation is checked once per W plane.
-        For k = 0 To pWRes - 1
+        For k As Integer = 0 To pWRes - 1
             If cancellationToken.IsCancellationRequested Then
                 Exit For
             End If
-            For j = 0 To pVRes - 1
+            For j As Integer = 0 To pVRes - 1
                 Dim currentByte As Byte = 0
                 Dim byteIndex As Integer = j * bytesPerRow + k * bytesPerRow * pVRes
                 For i = 0 To pURes - 1
@@ -810,16 +834,16 @@ Partial Public Class ScalarFieldEntity
     End Sub
 
     ''' <summary>
-    ''' Writes the layout that ReadFromStream expects: version 4 for releases before r2024_0_0_0 and
+    ''' Writes the layout that ReadFromStream expects: version 4 for releases before Aegis_2023_2 and
     ''' version 5 from then on. Only version 5 carries the ID.
     ''' </summary>
     Public Sub WriteToStream(outputStream As Stream, saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
         ' Write common entity properties
         Dim bw = New BinaryWriter(outputStream)
 
-        If saveAsReleaseVersion < calmeZo.Aegis.Base.Version.r2024_0_0_0 Then
+        If saveAsReleaseVersion < calmeZo.Aegis.Base.Version.Aegis_2023_2 Then
             bw.Write(4)
-        ElseIf saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.r2024_0_0_0 Then
+        ElseIf saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2023_2 Then
             bw.Write(5)
         Else
             Throw New VersionToWriteNotSupportedException(Me)
@@ -856,7 +880,7 @@ Partial Public Class ScalarFieldEntity
         End If
 
         ' ID
-        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.r2024_0_0_0 Then
+        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2023_2 Then
             bw.Write(pID)
         End If
 

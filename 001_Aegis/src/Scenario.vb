@@ -505,7 +505,7 @@ Partial Public Class Scenario
                 If bin.ReadBoolean Then
                     ' Assigned through the property so that the evaluation's ParentScenario is
                     ' set to this scenario.
-                    BlockModelEvaluation = BinaryReportWriters.RecreateBlockModelEvaluation(bin.ReadString(), Me)
+                    BlockModelEvaluation = Global.Aegis.BlockModelEvaluation.BlockModelEvaluationRings.Deserialize(bin.ReadString(), Me)
                 End If
             End If
             If release_version >= 12 Then
@@ -622,7 +622,7 @@ Partial Public Class Scenario
 
         bin.Write(_blockModelEvaluation IsNot Nothing)
         If _blockModelEvaluation IsNot Nothing Then
-            bin.Write(BinaryReportWriters.WriteBlockModelEvaluation(_blockModelEvaluation))
+            bin.Write(Global.Aegis.BlockModelEvaluation.BlockModelEvaluationRings.Serialize(_blockModelEvaluation))
         End If
         bin.Write(Variables.Count)
         If Variables.Any() Then

@@ -127,22 +127,22 @@ Public Class ScenarioAllCostTableHeader
                 ' The value is rounded before formatting, so the displayed digits follow the
                 ' rounding provider and not the raw quantity.
                 Dim dbl_quantity = _roundingProvider.Round(costItem.Quantity)
-                Dim quantity = dbl_quantity.ToString(Strings.ROUNDED_QUANTITY)
+                Dim quantity = dbl_quantity.ToString(My.Resources.ROUNDED_QUANTITY)
 
                 ' Units are appended to each cell only when the postfix is set to Values.
                 ' Otherwise the cell holds the bare rounded number.
                 Return If(Me.UnitPostfix = PostfixOptions.Values,
-                          String.Format(Strings.GENERIC_PROPERTY_VALUE_WITH_UNITS,
+                          String.Format(My.Resources.GENERIC_PROPERTY_VALUE_WITH_UNITS,
                                      quantity, costItem.CostModelRuleUnits),
                           quantity)
 
 
             Case TableField.CostObjectUnitCost
                 Dim dbl_cost = _roundingProvider.Round(costItem.CostModelRuleCost)
-                Dim cost = dbl_cost.ToString(Strings.DOUBLE_FORMAT_CURRENCY)
+                Dim cost = dbl_cost.ToString(My.Resources.DOUBLE_FORMAT_CURRENCY)
 
                 Return If(Me.UnitPostfix = PostfixOptions.Values,
-                   String.Format(Strings.GENERIC_PROPERTY_VALUE_WITH_UNITS,
+                   String.Format(My.Resources.GENERIC_PROPERTY_VALUE_WITH_UNITS,
                                      cost, currency_symbol),
                    cost)
 
@@ -152,10 +152,10 @@ Public Class ScenarioAllCostTableHeader
 
             Case TableField.CostObjectTotal
                 Dim dbl_total_cost = _roundingProvider.Round(costItem.TotalCostOfItem)
-                Dim total_cost = dbl_total_cost.ToString(Strings.DOUBLE_FORMAT_CURRENCY)
+                Dim total_cost = dbl_total_cost.ToString(My.Resources.DOUBLE_FORMAT_CURRENCY)
 
                 Return If(Me.UnitPostfix = PostfixOptions.Values,
-                   String.Format(Strings.GENERIC_PROPERTY_VALUE_WITH_UNITS,
+                   String.Format(My.Resources.GENERIC_PROPERTY_VALUE_WITH_UNITS,
                                      total_cost, currency_symbol),
                    total_cost)
 
@@ -195,12 +195,12 @@ Public Class ScenarioAllCostTableHeader
                 ' from the sum of the displayed rows. With rounding to two places, rows of
                 ' 1.004 and 1.004 each show 1.00, but the total shows 2.01.
                 Dim dbl_total = _roundingProvider.Round(data.Sum(Function(s) s.TotalCostOfItem))
-                Dim total = dbl_total.ToString(Strings.DOUBLE_FORMAT_CURRENCY)
+                Dim total = dbl_total.ToString(My.Resources.DOUBLE_FORMAT_CURRENCY)
 
                 ' The currency symbol follows the same postfix rule as the row cells, so the
                 ' footer matches the column.
                 Return If(Me.UnitPostfix = PostfixOptions.Values,
-               String.Format(Strings.GENERIC_PROPERTY_VALUE_WITH_UNITS,
+               String.Format(My.Resources.GENERIC_PROPERTY_VALUE_WITH_UNITS,
                                      total, currentySymbol),
                total)
 
@@ -226,19 +226,19 @@ Public Class ScenarioAllCostTableHeader
             Case TableField.CostObjectTotal
                 Return "Total"
             Case TableField.Charge
-                Return My.Resources.str_Charge1
+                Return My.Resources.UI_Strings.str_Charge4
             Case TableField.Ringset
-                Return My.Resources.str_Ringset2
+                Return My.Resources.UI_Strings.str_Ringset1
             Case TableField.Ring
-                Return My.Resources.str_Ring
+                Return My.Resources.UI_Strings.str_Ring
             Case TableField.Slot
                 Return "Slot"
             Case TableField.Hole
-                Return My.Resources.str_Hole1
+                Return My.Resources.UI_Strings.str_Hole
             Case TableField.PrimingPoint
-                Return My.Resources.str_Priming_Point1
+                Return My.Resources.UI_Strings.str_Priming_Point4
             Case TableField.Blast
-                Return My.Resources.str_Blast1
+                Return My.Resources.UI_Strings.str_Blast1
             Case Else
                 Return String.Empty
         End Select

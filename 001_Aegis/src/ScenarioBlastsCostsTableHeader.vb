@@ -148,15 +148,15 @@ Public Class ScenarioBlastsCostsTableHeader
       Case TableField.Blank
         Return String.Empty
       Case TableField.CostObjectName
-        Return My.Resources.UI_Strings.str_Cost_Name
+        Return My.Resources.UI_Strings.str_Name1
       Case TableField.CostObjectQuantity
-        Return My.Resources.UI_Strings.str_Cost_Quantity
+        Return My.Resources.UI_Strings.str_Quantity
       Case TableField.CostObjectUnitCost
-        Return My.Resources.UI_Strings.str_Cost_Unit_Cost
+        Return My.Resources.UI_Strings.str_Cost1
       Case TableField.CostObjectUnit
         Return My.Resources.UI_Strings.str_Cost_Unit
       Case TableField.CostObjectGroup
-        Return My.Resources.UI_Strings.str_Cost_Group
+        Return My.Resources.UI_Strings.str_Group
       Case TableField.CostObjectTotal
         Return My.Resources.UI_Strings.str_Cost_Total
 
@@ -170,7 +170,7 @@ Public Class ScenarioBlastsCostsTableHeader
       Case TableField.Hole
         Return My.Resources.UI_Strings.str_Hole
       Case TableField.Charge
-        Return My.Resources.UI_Strings.str_Charge
+        Return My.Resources.UI_Strings.str_Charge4
       Case TableField.PrimingPoint
         Return My.Resources.UI_Strings.str_Primer
       Case TableField.Blast

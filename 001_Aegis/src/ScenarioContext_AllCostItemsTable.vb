@@ -10,11 +10,21 @@ Imports Aegis.CostModelTableItemHelper
 Imports Aegis.My.Resources
 
 Public Class ScenarioContext_AllCostItemsTable : Inherits GenericSortableTableItem(Of ScenarioAllCostTableHeader.TableField)
+
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
     Public Const PI_CURRENCY_SYMBOL As String = "CurrencySymbol"
     Public Const PI_DISPLAYED_UNIT As String = "DisplayedUnits"
 
     Private _displayedUnit As DisplayedUnitType
-    Private _CURRENT_VERSION As Integer
+    Private Const _CURRENT_VERSION As Integer = 2
 
     Protected Overrides Function GetHeader() As String()
         Dim headers(_headers.Count - 1) As String
@@ -165,7 +175,7 @@ Public Class ScenarioContext_AllCostItemsTable : Inherits GenericSortableTableIt
         ' A parent version of 3 means the old generic table block follows the parent data. It
         ' must be read here, before this class's own block, matching the order used in
         ' writeToStream.
-        If ReadParentFromStream(inputStream, GetType(ReportTableItem)) = 3 Then
+        If ReadParentFromStream(inputStream, GetType(ScenarioAllCostTableHeader)) = 3 Then
             ReadOldGenericTableItem(inputStream)
         End If
 
@@ -194,10 +204,10 @@ Public Class ScenarioContext_AllCostItemsTable : Inherits GenericSortableTableIt
 
         w.Write(CInt(_displayedUnit))
 
-        ' Only v3_4_71 reaches this early return, since WriteVersion throws for every other
-        ' release below v4_1_76. That release writes version 1, and the reader skips the child
+        ' Only Aegis_2021_2 reaches this early return, since WriteVersion throws for every other
+        ' release below Aegis_2021_3. That release writes version 1, and the reader skips the child
         ' flag for version 1.
-        If saveAsReleaseVersion < calmeZo.Aegis.Base.Version.v4_1_76 Then
+        If saveAsReleaseVersion < calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             w.Flush()
             Return
         End If
@@ -209,13 +219,13 @@ Public Class ScenarioContext_AllCostItemsTable : Inherits GenericSortableTableIt
     End Sub
 
     ''' <summary>
-    ''' v3_4_71 is stamped as version 1, and v4_1_76 or later gets the current version. Any
+    ''' Aegis_2021_2 is stamped as version 1, and Aegis_2021_3 or later gets the current version. Any
     ''' other older release cannot be written.
     ''' </summary>
     Private Sub WriteVersion(writer As BinaryWriter, saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
-        If saveAsReleaseVersion = calmeZo.Aegis.Base.Version.v3_4_71 Then
+        If saveAsReleaseVersion = calmeZo.Aegis.Base.Version.Aegis_2021_2 Then
             writer.Write(1)
-        ElseIf saveAsReleaseVersion < calmeZo.Aegis.Base.Version.v4_1_76 Then
+        ElseIf saveAsReleaseVersion < calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             Throw New VersionToWriteNotSupportedException(Me)
         Else
             writer.Write(_CURRENT_VERSION)

@@ -3,6 +3,16 @@ Imports proj = calmeZo.Aegis.Base.Version
 Partial Public Class ScenarioContext_BlastCostsItemsTable
     Inherits GenericSortableTableItem(Of ScenarioBlastsCostsTableHeader.TableField)
 
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
 
 #Region "PROPERTIES"
     Public Const PI_CURRENCY_SYMBOL As String = "CurrencySymbol"
@@ -191,12 +201,12 @@ Partial Public Class ScenarioContext_BlastCostsItemsTable
     End Sub
 
 #Region "STREAM"
-    Private _CURRENT_VERSION As Integer
+    Private Const _CURRENT_VERSION As Integer = 2
 
     Public Overrides Sub ReadFromStream(inputStream As IO.Stream)
         ' The parent block comes first. Old-format parents also carry the older generic table
         ' data, which must be consumed before this class's own version number.
-        If ReadParentFromStream(inputStream, GetType(GenericTableItem(Of ScenarioBlastsCostsTableHeader.TableField))) = ReadParent.ReadOld Then
+        If ReadParentFromStream(inputStream, GetType(ScenarioBlastsCostsTableHeader)) = 3 Then
             ReadOldGenericTableItem(inputStream)
         End If
         Dim reader As New IO.BinaryReader(inputStream)
@@ -214,15 +224,15 @@ Partial Public Class ScenarioContext_BlastCostsItemsTable
 
     Public Overrides Sub writeToStream(outputStream As IO.Stream, saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
         WriteParentToStream(outputStream, saveAsReleaseVersion)
-        If GetCustomTableVersionBasedOnDesiredRelease(saveAsReleaseVersion) = CustomVersion.OldGenericAnnotationTableItem Then
+        If GetCustomTableVersionBasedOnDesiredRelease(saveAsReleaseVersion) = 3 Then
             WriteOldGenericTableItem(outputStream, saveAsReleaseVersion)
         End If
         Dim writer As New IO.BinaryWriter(outputStream)
         WriteVersion(writer, saveAsReleaseVersion)
         writer.Write(_displayedUnit)
         ' The True flag is written only where the version written is _CURRENT_VERSION. Release
-        ' preV24_2_0_9 gets version 1 with no flag, which matches the reader's check.
-        If saveAsReleaseVersion >= proj.preV24_2_1_0 Then
+        ' Aegis_2021_2 gets version 1 with no flag, which matches the reader's check.
+        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             writer.Write(True)
             WriteFromChild(outputStream, saveAsReleaseVersion)
         End If
@@ -233,12 +243,12 @@ Partial Public Class ScenarioContext_BlastCostsItemsTable
     End Sub
 
     Private Sub WriteVersion(writer As IO.BinaryWriter, saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
-        ' Only preV24_2_0_9 and releases from preV24_2_1_0 onward can be written. Any other target
+        ' Only Aegis_2021_2 and releases from Aegis_2021_3 onward can be written. Any other target
         ' release throws rather than producing a stream the reader cannot parse.
         Select Case saveAsReleaseVersion
-            Case proj.preV24_2_0_9
+            Case calmeZo.Aegis.Base.Version.Aegis_2021_2
                 writer.Write(1)
-            Case Is >= proj.preV24_2_1_0
+            Case Is >= calmeZo.Aegis.Base.Version.Aegis_2021_3
                 writer.Write(_CURRENT_VERSION)
             Case Else
                 Throw New calmeZo.Utilities.Serialization.Binary.VersionToWriteNotSupportedException(Me)

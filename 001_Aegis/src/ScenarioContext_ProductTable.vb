@@ -7,6 +7,16 @@ Imports UUBase.Common.DataStructures
 Partial Public Class ScenarioContext_ProductTable
     Inherits GenericSortableTableItem(Of ScenarioProductCostTableHeader.TableField)
 
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
     Public Const PI_CURRENCY_SYMBOL As String = "CurrencySymbol"
 
     Private _productType As CostModelTableItemHelper.ProductType
@@ -16,7 +26,7 @@ Partial Public Class ScenarioContext_ProductTable
     Private _displayedUnit As CostModelTableItemHelper.DisplayedUnitType
     Public Const PI_DISPLAYED_UNIT As String = "DisplayedUnits"
 
-    Private _CURRENT_VERSION As Integer
+    Private Const _CURRENT_VERSION As Integer = 2
 
 
     Protected Overrides Function GetHeader() As String()
@@ -107,7 +117,7 @@ Partial Public Class ScenarioContext_ProductTable
             ' AndAlso binds tighter than OrElse, so the flag is true for Native, or for
             ' Project only when the project is metric. Relative skips the conversion and keeps
             ' the items as returned.
-            filteredScenarioCostItems = CostModelTableItemHelper.SetScenarioCostItemsUnits(filteredScenarioCostItems, DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.Native OrElse DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.Project AndAlso _project.Metric)
+            filteredScenarioCostItems = CostModelTableItemHelper.SetScenarioCostItemsUnits(filteredScenarioCostItems, DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.Metric OrElse DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.Project AndAlso _project.Metric)
         End If
 
 

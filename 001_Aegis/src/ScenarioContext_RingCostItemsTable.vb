@@ -6,6 +6,16 @@ Imports UUBase.Common.DataStructures
 Public Class ScenarioContext_RingCostItemsTable
     Inherits GenericSortableTableItem(Of TableField)
 
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
 #Region "Member Variables"
 
     ''' <summary>
@@ -16,7 +26,7 @@ Public Class ScenarioContext_RingCostItemsTable
     Private _displayedUnit As CostModelTableItemHelper.DisplayedUnitType
     Public Const PI_DISPLAYED_UNIT As String = "DisplayedUnits"
 
-    Private _CURRENT_VERSION As Integer
+    Private Const _CURRENT_VERSION As Integer = 2
 
 #End Region
 
@@ -86,7 +96,7 @@ Public Class ScenarioContext_RingCostItemsTable
         ' and for metric projects, and false for imperial projects.
         If DisplayedUnits <> CostModelTableItemHelper.DisplayedUnitType.Relative Then
             keys = CostModelTableItemHelper.SetScenarioCostItemsUnits(keys,
-                                                                    DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.ModelDefault OrElse
+                                                                    DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.Metric OrElse
              (DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.Project AndAlso _project.Metric))
         End If
 
@@ -203,7 +213,7 @@ Public Class ScenarioContext_RingCostItemsTable
     Public Overrides Sub ReadFromStream(inputStream As IO.Stream)
         ' Reading must follow the write order: parent data, the old generic table block when the
         ' parent reports 3, version, displayed unit, then optional child data.
-        If ReadParentFromStream(inputStream, GetType(GenericSortableTableItem(Of TableField))) = 3 Then
+        If ReadParentFromStream(inputStream, GetType(ScenarioRingCostTableHeader)) = 3 Then
             ReadOldGenericTableItem(inputStream)
         End If
 
@@ -235,9 +245,9 @@ Public Class ScenarioContext_RingCostItemsTable
         Dim wrtr As New IO.BinaryWriter(outputStream)
         WriteVersion(wrtr, saveAsReleaseVersion)
         wrtr.Write(CInt(Me._displayedUnit))
-        ' The flag is written only for Pacifica and later. A Bali file gets version 1 from
+        ' The flag is written only for Aegis_2021_3 and later. A Aegis_2021_2 file gets version 1 from
         ' WriteVersion, and the reader then skips the flag.
-        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Pacifica Then
+        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             wrtr.Write(True)
             WriteFromChild(outputStream, saveAsReleaseVersion)
         End If
@@ -248,11 +258,11 @@ Public Class ScenarioContext_RingCostItemsTable
 
     Private Sub WriteVersion(writer As System.IO.BinaryWriter, saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
         Select Case saveAsReleaseVersion
-            Case calmeZo.Aegis.Base.Version.Bali
+            Case calmeZo.Aegis.Base.Version.Aegis_2021_2
                 writer.Write(1)
-            Case Is >= calmeZo.Aegis.Base.Version.Pacifica
+            Case Is >= calmeZo.Aegis.Base.Version.Aegis_2021_3
                 writer.Write(_CURRENT_VERSION)
-            ' Only Bali and Pacifica or later can be written. Any other release throws rather than
+            ' Only Aegis_2021_2 and Aegis_2021_3 or later can be written. Any other release throws rather than
             ' write a layout the reader cannot parse.
             Case Else
                 Throw New calmeZo.Utilities.Serialization.Binary.VersionToWriteNotSupportedException(Me)

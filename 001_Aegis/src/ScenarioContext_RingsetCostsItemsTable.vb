@@ -6,10 +6,20 @@ Imports UUBase.Common.Interfaces
 
 Partial Public Class ScenarioContext_RingsetCostsItemsTable
     Inherits GenericSortableTableItem(Of ScenarioRingsetCostsTableHeader.TableField)
+
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
     Public Const PI_CURRENCY_SYMBOL As String = "CurrencySymbol"
     Private _displayedUnit As DisplayedUnitType
     Public Const PI_DISPLAYED_UNIT As String = "DisplayedUnits"
-    Private _CURRENT_VERSION As Integer
+    Private Const _CURRENT_VERSION As Integer = 2
 
 #Region "Table property implementation"
 
@@ -133,9 +143,9 @@ Partial Public Class ScenarioContext_RingsetCostsItemsTable
     End Property
 
     <System.ComponentModel.Browsable(False)>
-    Public Overrides ReadOnly Property Context As UUBase.Common.Interfaces.IReportItem.ItemContext
+    Public Overrides ReadOnly Property Context As IReportItem.ItemContext
         Get
-            Return UUBase.Common.Interfaces.IReportItem.ItemContext.Scenario
+            Return IReportItem.ItemContext.Scenario
         End Get
     End Property
 
@@ -189,7 +199,7 @@ Partial Public Class ScenarioContext_RingsetCostsItemsTable
         ' The parent reader returns the stored table version. Version 3 means older generic table
         ' data follows and must be consumed here, before this class's own fields, matching the
         ' write order below.
-        If ReadParentFromStream(inputStream, GetType(TableItem)) = 3 Then
+        If ReadParentFromStream(inputStream, GetType(ScenarioRingsetCostsTableHeader)) = 3 Then
             ReadOldGenericTableItem(inputStream)
         End If
 
@@ -202,7 +212,7 @@ Partial Public Class ScenarioContext_RingsetCostsItemsTable
 
         _displayedUnit = CType(reader.ReadInt32(), DisplayedUnitType)
 
-        ' Files saved for release a1_3 carry version 1 and have no flag or child block, so nothing
+        ' Files saved for release Aegis_2021_2 carry version 1 and have no flag or child block, so nothing
         ' more is read for them.
         If version >= 2 Then
             If reader.ReadBoolean Then
@@ -225,7 +235,7 @@ Partial Public Class ScenarioContext_RingsetCostsItemsTable
         writer.Write(_displayedUnit)
         ' The flag is always True when written. The reader only looks for it when the stored
         ' version is at least 2.
-        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.a1_4 Then
+        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             writer.Write(True)
             WriteFromChild(outputStream, saveAsReleaseVersion)
         End If
@@ -233,13 +243,13 @@ Partial Public Class ScenarioContext_RingsetCostsItemsTable
     End Sub
 
     ''' <summary>
-    ''' Release a1_3 gets version 1 and releases before a1_4 throw. All other releases get the
+    ''' Release Aegis_2021_2 gets version 1 and releases before Aegis_2021_3 throw. All other releases get the
     ''' current version.
     ''' </summary>
     Private Sub WriteVersion(ByVal writer As System.IO.BinaryWriter, ByVal saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
-        If saveAsReleaseVersion = calmeZo.Aegis.Base.Version.a1_3 Then
+        If saveAsReleaseVersion = calmeZo.Aegis.Base.Version.Aegis_2021_2 Then
             writer.Write(1)
-        ElseIf saveAsReleaseVersion < calmeZo.Aegis.Base.Version.a1_4 Then
+        ElseIf saveAsReleaseVersion < calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             Throw New calmeZo.Utilities.Serialization.Binary.VersionToWriteNotSupportedException(Me)
         Else
             writer.Write(_CURRENT_VERSION)

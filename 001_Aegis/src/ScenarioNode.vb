@@ -40,6 +40,20 @@ Public Class ScenarioNode
     Public Shared ReadOnly BULK_OP_COMMAND As String = My.Resources.UI_Strings.str_Bulk_Operation
 
     ''' <summary>
+    ''' The node of a scenario: it follows the scenario's changes and its ring sets, blasts and
+    ''' reports, which it shows as its children.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, scenario As Scenario)
+        _global_settings = globalSettings
+        _scenario = scenario
+        AddHandler _scenario.PropertyChanged, AddressOf Scenario_PropertyChanged
+        AddHandler _scenario.RingSets.CollectionChanged, AddressOf Scenario_RingSets_CollectionChanged
+        AddHandler _scenario.Blasts.CollectionChanged, AddressOf Scenario_Blasts_CollectionChanged
+        AddHandler _scenario.BinaryReports.CollectionChanged, AddressOf Scenario_BinaryReports_CollectionChanged
+        LoadChildNodes()
+    End Sub
+
+    ''' <summary>
     ''' Only the project's active scenario shows as enabled, so at most one scenario node in a
     ''' project is enabled.
     ''' </summary>
@@ -285,6 +299,13 @@ Public Class WireframeCollectionNode
 
     Public Shared ReadOnly IMPORT_COMMAND As String = My.Resources.UI_Strings.str_Import1
     Public Shared ReadOnly CLEAR_ALL_COMMAND As String = My.Resources.UI_Strings.str_Clear_All
+
+    ''' <summary>The wireframes folder; it offers its commands only when wireframesExist.</summary>
+    Public Sub New(globalSettings As GlobalSettings, wireframesExist As Boolean)
+        MyBase.New(My.Resources.UI_Strings.str_Wireframes)
+        _global_settings = globalSettings
+        _wireframes_exist = wireframesExist
+    End Sub
 
     Public ReadOnly Property Actions As System.Collections.Generic.IEnumerable(Of NodeClass.ISupportsActions.Action) Implements NodeClass.ISupportsActions.Actions
         Get

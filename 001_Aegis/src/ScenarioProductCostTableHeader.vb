@@ -36,7 +36,7 @@ Public Class ScenarioProductCostTableHeader
                 ' was previously shown after each value.
                 Me.UnitPostfix = PostfixOptions.Header
 
-                Me.OnPropertyChanged(My.Resources.UI_Strings.str_ColumnValue)
+                Me.OnPropertyChanged(COLUMN_VALUE_PROPERTY_IDENTIFIER)
             End If
         End Set
     End Property
@@ -183,33 +183,33 @@ Public Class ScenarioProductCostTableHeader
         Select Case val
 
             Case TableField.CostObjectName
-                Return My.Resources.TableHeader_ScenarioCostItem_Name
+                Return My.Resources.UI_Strings.str_Name1
             Case TableField.CostObjectQuantity
-                Return My.Resources.TableHeader_ScenarioCostItem_Quantity
+                Return My.Resources.UI_Strings.str_Quantity
             Case TableField.CostObjectUnitCost
-                Return My.Resources.TableHeader_ScenarioCostItem_Cost
+                Return My.Resources.UI_Strings.str_Cost1
             Case TableField.CostObjectUnit
-                Return My.Resources.TableHeader_ScenarioCostItem_Unit
+                Return My.Resources.UI_Strings.str_Unit
             Case TableField.CostObjectGroup
-                Return My.Resources.TableHeader_ScenarioCostItem_Group
+                Return My.Resources.UI_Strings.str_Group
             Case TableField.CostObjectTotal
-                Return My.Resources.TableHeader_ScenarioCostItem_Total
+                Return My.Resources.UI_Strings.str_Total
 
             Case TableField.Blast
-                Return My.Resources.str_Blast
+                Return My.Resources.UI_Strings.str_Blast
             Case TableField.Charge
-                Return My.Resources.str_Charge
+                Return My.Resources.UI_Strings.str_Charge4
             Case TableField.Hole
-                Return My.Resources.str_Hole
+                Return My.Resources.UI_Strings.str_Hole
 
             Case TableField.PrimingPoint
-                Return My.Resources.str_Priming_Point
+                Return My.Resources.UI_Strings.str_Priming_Point4
             Case TableField.Ring
-                Return My.Resources.str_Ring
+                Return My.Resources.UI_Strings.str_Ring
             Case TableField.Slot
-                Return My.Resources.str_Slot
+                Return My.Resources.UI_Strings.str_Slot
             Case TableField.Ringset
-                Return My.Resources.str_Ringset
+                Return My.Resources.UI_Strings.str_Ringset1
 
             ' Blank has no resource and gives an empty string.
             Case Else

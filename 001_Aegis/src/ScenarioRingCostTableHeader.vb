@@ -169,11 +169,9 @@ Public Class ScenarioRingCostTableHeader
             Case TableField.Blast
                 displayValue = My.Resources.UI_Strings.str_Blast
             Case TableField.Charge
-                ' Charge and Hole labels come from the PropertyKeys resources, while the other
-                ' labels come from UI_Strings.
-                displayValue = My.Resources.PropertyKeys.str_Charge
+                displayValue = My.Resources.UI_Strings.str_Charge4
             Case TableField.Hole
-                displayValue = My.Resources.PropertyKeys.str_Hole
+                displayValue = My.Resources.UI_Strings.str_Hole
             Case TableField.PrimingPoint
                 displayValue = My.Resources.UI_Strings.str_Priming_Point4
             Case TableField.Ring

@@ -18,7 +18,7 @@ Public Class SelectReportPages
         MyBase.New()
 
         Me.SelectedPages = Nothing
-        Me.Icon = AEGIS
+        Me.Icon = My.Resources.AEGIS
 
         InitializeComponent()
 
@@ -73,7 +73,7 @@ Public Class SelectReportPages
 
 
             Me.PagesListbox.CheckBoxesVisible = True
-            Me.PagesListbox.SelectionMode = eSelectionMode.None
+            Me.PagesListbox.SelectionMode = DevComponents.DotNetBar.eSelectionMode.None
             Me.PagesListbox.FadeEffect = True
             ' No Tag is set here. That is how the select-all entry is told apart from page
             ' entries.

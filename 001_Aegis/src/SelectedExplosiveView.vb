@@ -13,6 +13,7 @@ Imports CalteNor
 Public Class SelectedExplosiveView
     Inherits BaseGlobalDisplayUnitsControl
     Implements CalteNor.IProdiveUnitSelection
+    Implements CalteNor.IHandleGlobalDisplayUnits
 
 #Region " Private Properties - Documentation "
     Private _charge_diameters As System.ComponentModel.BindingList(Of UUBase.Common.Core.ExplosiveChargeDiameter)
@@ -36,7 +37,7 @@ Public Class SelectedExplosiveView
 
 #Region " Properties - Global Display Units "
     '''<inheritdoc/>
-    Public Overloads Property GlobalSettings As GlobalSettings Implements IGlobalDisplayUnitControl.GlobalSettings
+    Public Overloads Property GlobalSettings As GlobalSettings
         Get
             Return MyBase.GlobalSettings
         End Get
@@ -106,10 +107,10 @@ Public Class SelectedExplosiveView
     Private Sub InitializeGrids()
         Me.grid_diameters.PrimaryGrid.ReadOnly = True
         Me.grid_diameters.DisplayBaseUnits = DisplayBaseUnits
-        Me.grid_diameters.ChangeNumberOfDecimals(2)
+        ControlExtensions.ChangeNumberOfDecimals(Me.grid_diameters, 2)
 
         Me.grid_parameters.DisplayBaseUnits = DisplayBaseUnits
-        Me.grid_parameters.ChangeNumberOfDecimals(2)
+        ControlExtensions.ChangeNumberOfDecimals(Me.grid_parameters, 2)
 
         UpdateUnitSelectorGrid()
         UpdateParametersGrid()
@@ -314,7 +315,7 @@ Public Class SelectedExplosiveView
                 If explosive Is Nothing OrElse Me.IsNothingSelected Then
                     Me.txt_vod_paramerters1.DisplayState = CalteNor.IDisplayErrorHighlight.State.Normal
                 Else
-                    Me.txt_vod_paramerters1.DisplayState = CalteNor.IDisplayErrorHighlight.State.Error
+                    Me.txt_vod_paramerters1.DisplayState = CalteNor.IDisplayErrorHighlight.State.Errors
                 End If
 
                 Me.IsNoVODParameteSelected = True
@@ -402,7 +403,7 @@ Public Class SelectedExplosiveView
     ''' Sets/Gets whether to show or hide the digit and unit selector for all controls.
     ''' </summary>
     ''' <remarks></remarks>
-    Public Property DisplayUnitSelector As Boolean
+    Public Property DisplayUnitSelector As Boolean Implements CalteNor.IProdiveUnitSelection.DisplayUnitSelector
         Get
             Return _display_unit_selector
         End Get
@@ -412,7 +413,7 @@ Public Class SelectedExplosiveView
 
                 _display_unit_selector = value
 
-                Me.ShowUnitSelectors(_display_unit_selector)
+                ControlExtensions.ShowUnitSelectors(Me, _display_unit_selector)
 
                 OnPropertyChanged(PI_DISPLAY_UNIT_SELECTORS)
             End If

@@ -93,27 +93,27 @@ Public Class SelectedRockView
         ' Strings 
         textbox_type.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            textbox_type.DataBindings.Add(New Binding("Text", Controller.Rock, PropertyNames.ROCK_TYPE, True, DataSourceUpdateMode.OnPropertyChanged))
+            textbox_type.DataBindings.Add(New Binding("Text", Controller.Rock, NameOf(Rock.RockType), True, DataSourceUpdateMode.OnPropertyChanged))
         End If
 
         textbox_comments.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            textbox_comments.DataBindings.Add(New Binding("Rtf", Controller.Rock, PropertyNames.COMMENTS, True, DataSourceUpdateMode.OnPropertyChanged))
+            textbox_comments.DataBindings.Add(New Binding("Rtf", Controller.Rock, NameOf(Rock.Comments), True, DataSourceUpdateMode.OnPropertyChanged))
         End If
 
         textbox_datasource.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            textbox_datasource.DataBindings.Add(New Binding("Text", Controller.Rock, PropertyNames.DATA_SOURCE, True, DataSourceUpdateMode.OnPropertyChanged))
+            textbox_datasource.DataBindings.Add(New Binding("Text", Controller.Rock, NameOf(Rock.DataSource), True, DataSourceUpdateMode.OnPropertyChanged))
         End If
 
         textbox_alias.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            textbox_alias.DataBindings.Add(New Binding("Text", Controller.Rock, PropertyNames.ROCK_ALIAS, True, DataSourceUpdateMode.OnPropertyChanged))
+            textbox_alias.DataBindings.Add(New Binding("Text", Controller.Rock, NameOf(Rock.RockAlias), True, DataSourceUpdateMode.OnPropertyChanged))
         End If
 
         textbox_name.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            textbox_name.DataBindings.Add(New Binding("Text", Controller.Rock, PropertyNames.NAME, True, DataSourceUpdateMode.OnPropertyChanged))
+            textbox_name.DataBindings.Add(New Binding("Text", Controller.Rock, NameOf(Rock.Name), True, DataSourceUpdateMode.OnPropertyChanged))
         End If
 
         ' Doubles 
@@ -122,107 +122,107 @@ Public Class SelectedRockView
             ' Numeric fields push changes on validation, while the text fields above push on every
             ' property change. All of these controls are read-only, so in practice the bindings
             ' only carry values from the rock to the screen.
-            dui_density.DataBindings.Add(New Binding("number", Controller.Rock, PropertyNames.DENSITY, True, DataSourceUpdateMode.OnValidation))
+            dui_density.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Controller.Rock, NameOf(Rock.Density), True, DataSourceUpdateMode.OnValidation))
         End If
 
         dui_pwave.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            dui_pwave.DataBindings.Add(New Binding("number", Controller.Rock, PropertyNames.PWAVE_VELOCITY, True, DataSourceUpdateMode.OnValidation))
+            dui_pwave.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Controller.Rock, NameOf(Rock.PWaveVelocity), True, DataSourceUpdateMode.OnValidation))
         End If
 
         dui_swave.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            dui_swave.DataBindings.Add(New Binding("number", Controller.Rock, PropertyNames.SWAVE_VELOCITY, True, DataSourceUpdateMode.OnValidation))
+            dui_swave.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Controller.Rock, NameOf(Rock.SWaveVelocity), True, DataSourceUpdateMode.OnValidation))
         End If
 
         dui_specific_density.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            dui_specific_density.DataBindings.Add(New Binding("number", Controller.Rock, PropertyNames.SPECIFIC_DENSITY, True, DataSourceUpdateMode.OnValidation))
+            dui_specific_density.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Controller.Rock, NameOf(Rock.SpecificDensity), True, DataSourceUpdateMode.OnValidation))
         End If
 
         dui_insitu_block_size.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            dui_insitu_block_size.DataBindings.Add(New Binding("number", Controller.Rock, PropertyNames.INSITU_BLOCK_SIZE, True, DataSourceUpdateMode.OnValidation))
+            dui_insitu_block_size.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Controller.Rock, NameOf(Rock.InSituBlockSize), True, DataSourceUpdateMode.OnValidation))
         End If
 
         dui_block_size_variance.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            dui_block_size_variance.DataBindings.Add(New Binding("number", Controller.Rock, PropertyNames.BLOCK_SIZE_VARIANCE, True, DataSourceUpdateMode.OnValidation))
+            dui_block_size_variance.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Controller.Rock, NameOf(Rock.BlockSizeVariance), True, DataSourceUpdateMode.OnValidation))
         End If
 
         dui_scs.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            dui_scs.DataBindings.Add(New Binding("number", Controller.Rock, PropertyNames.STATIC_COMPRESSIVE_STRENGTH, True, DataSourceUpdateMode.OnValidation))
+            dui_scs.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Controller.Rock, NameOf(Rock.StaticCompressiveStrength), True, DataSourceUpdateMode.OnValidation))
         End If
 
         dui_sts.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            dui_sts.DataBindings.Add(New Binding("number", Controller.Rock, PropertyNames.STATIC_TENSILE_STRENGTH, True, DataSourceUpdateMode.OnValidation))
+            dui_sts.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Controller.Rock, NameOf(Rock.StaticTensileStrength), True, DataSourceUpdateMode.OnValidation))
         End If
 
         dui_rmr.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            dui_rmr.DataBindings.Add(New Binding("number", Controller.Rock, PropertyNames.RMR, True, DataSourceUpdateMode.OnValidation))
+            dui_rmr.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Controller.Rock, NameOf(Rock.RMR), True, DataSourceUpdateMode.OnValidation))
         End If
 
         dui_rqd.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            dui_rqd.DataBindings.Add(New Binding("number", Controller.Rock, PropertyNames.RQD, True, DataSourceUpdateMode.OnValidation))
+            dui_rqd.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Controller.Rock, NameOf(Rock.RQD), True, DataSourceUpdateMode.OnValidation))
         End If
 
         dui_jrc.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            dui_jrc.DataBindings.Add(New Binding("number", Controller.Rock, PropertyNames.JRC, True, DataSourceUpdateMode.OnValidation))
+            dui_jrc.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Controller.Rock, NameOf(Rock.JRC), True, DataSourceUpdateMode.OnValidation))
         End If
 
         dui_youngs_modulus.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            dui_youngs_modulus.DataBindings.Add(New Binding("number", Controller.Rock, PropertyNames.YOUNGS_MODULUS, True, DataSourceUpdateMode.OnValidation))
+            dui_youngs_modulus.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Controller.Rock, NameOf(Rock.YoungsModulus), True, DataSourceUpdateMode.OnValidation))
         End If
 
         dui_bulk_modulus.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            dui_bulk_modulus.DataBindings.Add(New Binding("number", Controller.Rock, PropertyNames.BULK_MODULUS, True, DataSourceUpdateMode.OnValidation))
+            dui_bulk_modulus.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Controller.Rock, NameOf(Rock.BulkModulus), True, DataSourceUpdateMode.OnValidation))
         End If
 
         dui_shear_modulus.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            dui_shear_modulus.DataBindings.Add(New Binding("number", Controller.Rock, PropertyNames.SHEAR_MODULUS, True, DataSourceUpdateMode.OnValidation))
+            dui_shear_modulus.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Controller.Rock, NameOf(Rock.ShearModulus), True, DataSourceUpdateMode.OnValidation))
         End If
 
         dui_dcs.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            dui_dcs.DataBindings.Add(New Binding("number", Controller.Rock, PropertyNames.DYNAMIC_COMPRESSIVE_STRENGTH, True, DataSourceUpdateMode.OnValidation))
+            dui_dcs.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Controller.Rock, NameOf(Rock.DynamicCompressiveStrength), True, DataSourceUpdateMode.OnValidation))
         End If
 
         dui_dts.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            dui_dts.DataBindings.Add(New Binding("number", Controller.Rock, PropertyNames.DYNAMIC_TENSILE_STRENGTH, True, DataSourceUpdateMode.OnValidation))
+            dui_dts.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Controller.Rock, NameOf(Rock.DynamicTensileStrength), True, DataSourceUpdateMode.OnValidation))
         End If
 
         dui_iscs.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            dui_iscs.DataBindings.Add(New Binding("number", Controller.Rock, PropertyNames.INSITU_COMPRESSIVE_STRENGTH, True, DataSourceUpdateMode.OnValidation))
+            dui_iscs.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Controller.Rock, NameOf(Rock.InsituCompressiveStrength), True, DataSourceUpdateMode.OnValidation))
         End If
 
         dui_ists.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            dui_ists.DataBindings.Add(New Binding("number", Controller.Rock, PropertyNames.INSITU_TENSILE_STRENGTH, True, DataSourceUpdateMode.OnValidation))
+            dui_ists.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Controller.Rock, NameOf(Rock.InsituTensileStrength), True, DataSourceUpdateMode.OnValidation))
         End If
 
         dui_facture_index.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            dui_facture_index.DataBindings.Add(New Binding("number", Controller.Rock, PropertyNames.ROCK_FACTURE_INDEX, True, DataSourceUpdateMode.OnValidation))
+            dui_facture_index.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Controller.Rock, NameOf(Rock.FractureIndex), True, DataSourceUpdateMode.OnValidation))
         End If
 
         dui_poisson_ratio.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            dui_poisson_ratio.DataBindings.Add(New Binding("number", Controller.Rock, PropertyNames.PO_ISSONS_RATIO, True, DataSourceUpdateMode.OnValidation))
+            dui_poisson_ratio.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Controller.Rock, NameOf(Rock.PoissonsRatio), True, DataSourceUpdateMode.OnValidation))
         End If
 
         dui_crack_velocity.DataBindings.Clear()
         If Not Controller.Rock Is Nothing Then
-            dui_crack_velocity.DataBindings.Add(New Binding("number", Controller.Rock, PropertyNames.CRACK_VELOCITY, True, DataSourceUpdateMode.OnValidation))
+            dui_crack_velocity.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Controller.Rock, NameOf(Rock.CrackVelocity), True, DataSourceUpdateMode.OnValidation))
         End If
     End Sub
 #End Region ' GLOBAL SUBSCRIPTIONS
@@ -269,7 +269,7 @@ Public Class SelectedRockView
     End Property
 
 
-    Public Property DisplayUnitSelector As Boolean
+    Public Property DisplayUnitSelector As Boolean Implements IProdiveUnitSelection.DisplayUnitSelector
         Get
             Return _show_units
         End Get
@@ -281,7 +281,7 @@ Public Class SelectedRockView
 
                 _show_units = value
 
-                Me.ShowUnitSelectors(_show_units)
+                ControlExtensions.ShowUnitSelectors(Me, _show_units)
 
                 OnPropertyChanged(PI_DISPLAY_UNIT_SELECTORS)
 
@@ -338,29 +338,29 @@ Public Class SelectedRockView
     ''' get a digit count.
     ''' </summary>
     Private Sub SetDisplayUnits()
-        dui_density.Initialize(New DensityConverter(Units.kgm3), Units.kgm3, BaseUnits.kgm3, DisplayBaseUnits, 3)
-        dui_insitu_block_size.Initialize(New LengthConverter(Units.m), Units.m, BaseUnits.m, DisplayBaseUnits, 3)
+        ControlExtensions.Initialize(dui_density, New DensityConverter(Density.Unit.kgm3, Density.Unit.t_m3), Density.Unit.kgm3, Density.Unit.t_m3, DisplayBaseUnits, 3)
+        ControlExtensions.Initialize(dui_insitu_block_size, New LengthConverter(Length.Unit.m, Length.Unit.ft), Length.Unit.m, Length.Unit.ft, DisplayBaseUnits, 3)
 
         'Modulii
-        ControlExtensions.Initialize(New Control() {dui_youngs_modulus, dui_bulk_modulus, dui_shear_modulus}, New PressureConverter(Units.GPa), Units.GPa, BaseUnits.GPa, DisplayBaseUnits, 2)
+        ControlExtensions.Initialize(New Control() {dui_youngs_modulus, dui_bulk_modulus, dui_shear_modulus}, New PressureConverter(Pressure.Unit.GPa, Pressure.Unit.Mpsi), Pressure.Unit.GPa, Pressure.Unit.Mpsi, DisplayBaseUnits, 2)
 
         'Strengths 
-        ControlExtensions.Initialize(New Control() {dui_iscs, dui_ists, dui_dcs, dui_dts, dui_scs, dui_sts}, New PressureConverter(Units.kPa), Units.kPa, BaseUnits.kPa, DisplayBaseUnits, 2)
+        ControlExtensions.Initialize(New Control() {dui_iscs, dui_ists, dui_dcs, dui_dts, dui_scs, dui_sts}, New PressureConverter(Pressure.Unit.kPa, Pressure.Unit.psi), Pressure.Unit.kPa, Pressure.Unit.psi, DisplayBaseUnits, 2)
 
-        dui_specific_density.Initialize(New SpecificVolumeConverter(Units.mLkg), Units.mLkg, BaseUnits.mLkg, DisplayBaseUnits, 3)
+        ControlExtensions.Initialize(dui_specific_density, New SpecificVolumeConverter(SpecificVolume.Unit.mLkg, SpecificVolume.Unit.sv), SpecificVolume.Unit.mLkg, SpecificVolume.Unit.sv, DisplayBaseUnits, 3)
 
-        ControlExtensions.Initialize(New Control() {dui_pwave, dui_swave, dui_crack_velocity}, New VelocityConverter(Units.ms), Units.ms, BaseUnits.ms, DisplayBaseUnits, 2)
+        ControlExtensions.Initialize(New Control() {dui_pwave, dui_swave, dui_crack_velocity}, New VelocityConverter(Velocity.Unit.ms, Velocity.Unit.ft_s), Velocity.Unit.ms, Velocity.Unit.ft_s, DisplayBaseUnits, 2)
 
         '### FORMS ###
-        dui_poisson_ratio.NumberOfSignificantDigits = 3
+        dui_poisson_ratio.DisplayedDigits = 3
 
-        dui_block_size_variance.NumberOfSignificantDigits = 1
+        dui_block_size_variance.DisplayedDigits = 1
 
-        dui_facture_index.NumberOfSignificantDigits = 2
+        dui_facture_index.DisplayedDigits = 2
 
-        dui_rmr.NumberOfSignificantDigits = 1
-        dui_jrc.NumberOfSignificantDigits = 1
-        dui_rqd.NumberOfSignificantDigits = 1
+        dui_rmr.DisplayedDigits = 1
+        dui_jrc.DisplayedDigits = 1
+        dui_rqd.DisplayedDigits = 1
     End Sub
 
 #End Region ' METHODS

@@ -19,6 +19,10 @@ Public Class SequenceTableItem
 
     Private _numberOfColumns As Integer
 
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
     ''' <summary>
     ''' Delay, DelayNumber and UniqueDelays columns keep RoundTo at 1.0, so any edit to their
     ''' rounding is put back.

@@ -29,7 +29,7 @@ Public Class SimpleDelimitedInputTestForm
         Static is_metric As Boolean
 
         ' Custom units leave is_metric unchanged.
-        If Me.Units = AwesomeGridEnumerations.GridUnits.UserUnits1 Then
+        If Me.Units = AwesomeGridEnumerations.GridUnits.ColumnSpecific Then
         Else
             If Me.Units = AwesomeGridEnumerations.GridUnits.Metric OrElse (Me.Units = AwesomeGridEnumerations.GridUnits.Project AndAlso ActiveProject.Metric = True) Then
                 is_metric = True
@@ -121,7 +121,7 @@ next_control:
         ElseIf Me.btn_project_units.Checked Then
             Me.Units = AwesomeGridEnumerations.GridUnits.Project
         Else
-            Me.Units = AwesomeGridEnumerations.GridUnits.UserUnits1
+            Me.Units = AwesomeGridEnumerations.GridUnits.ColumnSpecific
         End If
     End Sub
 
@@ -137,7 +137,7 @@ next_control:
                 m_units = value
                 Me.InitializeDoubleInputs()
                 ' Unit selectors are shown only for custom units.
-                ControlExtensions.ShowUnitSelectors(Me, Me.Units = AwesomeGridEnumerations.GridUnits.UserUnits1)
+                ControlExtensions.ShowUnitSelectors(Me, Me.Units = AwesomeGridEnumerations.GridUnits.ColumnSpecific)
             End If
         End Set
     End Property

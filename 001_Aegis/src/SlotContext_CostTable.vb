@@ -252,7 +252,7 @@ Public Class SlotContext_CostTable
 
 		writer.Write(CInt(_displayedUnit))
 		' Written only from 2023_1_8_0 on. This matches the reader's version >= 2 check.
-		If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.v2023_1_8_0 Then
+		If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2023_2 Then
 			writer.Write(True)
 			WriteFromChild(outputStream, saveAsReleaseVersion)
 		End If
@@ -263,9 +263,9 @@ Public Class SlotContext_CostTable
 	Private Sub WriteVersion(writer As BinaryWriter, saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
 		' 2023_1_7_0 files carry version 1, so the reader skips the child block. Releases
 		' before that cannot be written.
-		If saveAsReleaseVersion = calmeZo.Aegis.Base.Version.v2023_1_7_0 Then
+		If saveAsReleaseVersion = calmeZo.Aegis.Base.Version.Aegis_2023_1 Then
 			writer.Write(1)
-		ElseIf saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.v2023_1_8_0 Then
+		ElseIf saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2023_2 Then
 			writer.Write(_CURRENT_VERSION)
 		Else
 			Throw New VersionToWriteNotSupportedException(Me)

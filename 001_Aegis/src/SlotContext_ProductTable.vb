@@ -244,7 +244,7 @@ Partial Public Class SlotContext_ProductTable
         writer.Write(CType(_displayedUnit, Int32))
         ' Only DR2 and later releases get the flag and child data. WriteVersion writes 1 for
         ' 2021_2_2, and the reader skips the flag for version 1, so both sides stay aligned.
-        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2022_1_DR2 Then
+        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2022_1 Then
             writer.Write(True)
             WriteFromChild(outputStream, saveAsReleaseVersion)
         End If
@@ -259,9 +259,9 @@ Partial Public Class SlotContext_ProductTable
     ''' instead of producing a stream no reader expects.
     ''' </summary>
     Private Sub WriteVersion(ByVal writer As IO.BinaryWriter, saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
-        If saveAsReleaseVersion = calmeZo.Aegis.Base.Version.Aegis_2021_2_2 Then
+        If saveAsReleaseVersion = calmeZo.Aegis.Base.Version.Aegis_2021_2 Then
             writer.Write(1)
-        ElseIf saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2022_1_DR2 Then
+        ElseIf saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2022_1 Then
             writer.Write(_CURRENT_VERSION)
         Else
             Throw New VersionToWriteNotSupportedException(Me)

@@ -997,7 +997,7 @@ Partial Public Class SlotEditor
 
         Dim clpData As New System.IO.MemoryStream()
 
-        SlotPattern.WriteHolesToStream(_slotRenderer.SelectedHoles, clpData, calmeZo.Aegis.Base.Version.Current)
+        SlotPattern.WriteHolesToStream(_slotRenderer.SelectedHoles, clpData, calmeZo.Aegis.Base.Versions.Releases.Current)
         clpData.Flush()
 
         ' The holes are stored under the application's own clipboard format, serialized with the

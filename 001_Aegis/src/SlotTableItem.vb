@@ -6,6 +6,10 @@ Imports calmeZo.Aegis.Base
 Public Class SlotTableItem
 Inherits CustomTableWithTotalsItem
 
+
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
     Public Const PI_HOLE_SORT_ORDER = "HoleSortOrder" 'Is supposed to be an enum of type TableSortOptions.SortByOptions
 
     Private _HoleSortOrder As UUBase.Common.Sorting.TableSortOptions.SortByOptions

@@ -151,7 +151,7 @@ Public Class SmallSettingsMenuButtonItem
             m_useSuperTooltip = value
 
             If m_useSuperTooltip Then
-                SuperTooltip.SetSuperTooltip(Me, New SuperTooltipInfo(My.Resources.UI_Strings.str_Copy, "", My.Resources.UI_Strings.str_Allows_the_user_to_copy_all_of_the_input, ImageResources.Icons.clipboard_copy_32x32, Nothing, eTooltipColor.Gray))
+                SuperTooltip.SetSuperTooltip(Me, New SuperTooltipInfo(My.Resources.UI_Strings.str_Copy, "", My.Resources.UI_Strings.str_Allows_the_user_to_copy_all_of_the_input, My.Resources.clipboard_copy_32x32, Nothing, eTooltipColor.Gray))
             Else
                 SuperTooltip.SetSuperTooltip(Me, Nothing)
             End If
@@ -339,17 +339,17 @@ Public Class SmallSettingsMenuButtonItem
         btn_chart_options.Name = "btn_chart_options"
         btn_chart_options.Text = My.Resources.UI_Strings.str_Options1
         btn_chart_options.Visible = False
-        btn_chart_options.Image = ImageResources.Icons.settings_options_16x16
+        btn_chart_options.Image = My.Resources.settings_options_16x16
         '
         'SmallSettingsMenuButtonItem
         '
         AutoExpandOnClick = True
         Text = My.Resources.UI_Strings.str_Settings
-        Image = ImageResources.Icons.settings_options_16x16
+        Image = My.Resources.settings_options_16x16
         Name = "btn_settings_item"
         SubItems.AddRange(New BaseItem() {lbl_decimals, btn_data_unit_selectors, btn_show_trailing_zeros, lbl_chart, btn_pressure_scale_y_axis, btn_metric, btn_chart_options})
         SuperTooltip = New SuperTooltip
-        SuperTooltip.SetSuperTooltip(Me, New SuperTooltipInfo(My.Resources.UI_Strings.str_Settings, "", My.Resources.UI_Strings.str_Allow_the_user_to_change_how_the, ImageResources.Icons.settings_options_40x40, Nothing, eTooltipColor.Gray))
+        SuperTooltip.SetSuperTooltip(Me, New SuperTooltipInfo(My.Resources.UI_Strings.str_Settings, "", My.Resources.UI_Strings.str_Allow_the_user_to_change_how_the, My.Resources.settings_options_40x40, Nothing, eTooltipColor.Gray))
     End Sub
 
 End Class

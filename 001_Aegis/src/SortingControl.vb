@@ -17,6 +17,16 @@ Partial Public Class SortingColumn(Of T)
 
     Private Const CURRENT_VERSION As Integer = 1
 
+    Public Sub New()
+        PI_COLUMN = NameOf(Column)
+    End Sub
+
+    ''' <summary>A sorting column read back from the stream, as Write wrote it.</summary>
+    Public Sub New(inputStream As Stream)
+        Me.New()
+        Read(inputStream)
+    End Sub
+
     Public Sub New(column As T, ascending As Boolean)
         Me.New()
         Me.Column = column

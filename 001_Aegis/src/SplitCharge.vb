@@ -30,7 +30,7 @@ Partial Public Class SplitCharge
         num_result.Sort()
         ' ToString uses the current culture, so these strings must be parsed back under the same
         ' culture.
-        _global.StringMap(DISTANCE_FROM_COLLAR_KEY) = String.Join(My.Resources.Keys.一般貼ける稀少薄, (From this_num In num_result Select this_num.ToString))
+        _global.StringMap(DISTANCE_FROM_COLLAR_KEY) = String.Join(My.Resources.Keys.一般貼ける稀少薄, (From this_num In num_result Select numberText = this_num.ToString))
         _global.StringMap(STEMMING_LENGTH_COLLAR_KEY) = StemmingLengthTextbox.Value.ToString
         ' Stored as "True" or "False".
         _global.StringMap(APPLY_TO_ALL_HOLES_KEY) = ApplyToAllHolesCheckbox.Checked.ToString

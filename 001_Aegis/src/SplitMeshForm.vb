@@ -15,11 +15,26 @@ Public Class SplitMeshForm
 
     Private WithEvents _controller As SplitMeshExportController
 
+    ''' <summary>The form splitting a mesh of the project into its separate pieces, for the scenario given.</summary>
+    Public Sub New(globalSettings As GlobalSettings, scenario As Scenario)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _controller = New SplitMeshExportController() With {
+            .CloneScenario = scenario,
+            .SplitMeshController = New SplitMeshController()
+        }
+        DataBindingFirstControls()
+    End Sub
+
+    Private Sub SplitMeshForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        OnFormClosing()
+    End Sub
+
     Private Sub DataBindingFirstControls()
         textbox_group_name.DataBindings.Clear()
         ' OnPropertyChanged pushes every keystroke to the controller, so GroupName is current when
         ' OK is clicked. Clearing first keeps repeated calls from binding Text twice.
-        textbox_group_name.DataBindings.Add(New Binding(UU_Resources.PropertyNames.Text, _controller, UU_Resources.PropertyNames.SplitMeshGroupName, False, DataSourceUpdateMode.OnPropertyChanged))
+        textbox_group_name.DataBindings.Add(New Binding("Text", _controller, SplitMeshExportController.PI_GROUP_NAME, False, DataSourceUpdateMode.OnPropertyChanged))
     End Sub
 
     Private Sub DataBindingCadViewport()

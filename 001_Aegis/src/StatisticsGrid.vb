@@ -3,7 +3,7 @@ Imports DevComponents.DotNetBar.SuperGrid
 Partial Public Class StatisticsGrid
     Inherits UnitSelectorColumnGrid
 
-    Private _data_source As BindingList(Of StatisticalItem)
+    Private _data_source As System.ComponentModel.BindingList(Of StatisticalItem)
 
     Private Sub _set_label_heights(sv As GridPanel)
         ' Only a GridRow gets the bold font, so an empty panel is left unstyled.
@@ -28,7 +28,7 @@ Partial Public Class StatisticsGrid
     Public Sub UpdateGrid(stats As List(Of StatisticalItem))
         ' BindingList wraps stats without copying it, so edits made through the grid binding
         ' change the caller's list.
-        _data_source = New BindingList(Of StatisticalItem)(stats)
+        _data_source = New System.ComponentModel.BindingList(Of StatisticalItem)(stats)
         PrimaryGrid.DataSource = _data_source
 
     End Sub

@@ -18,6 +18,10 @@ Imports UUBase.BaseBase
 Partial Public Class StopeDiameterTableItem
     Inherits CustomTableWithTotalsItem
 
+
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
 #Region " Public properties "
 
     ''' <summary>

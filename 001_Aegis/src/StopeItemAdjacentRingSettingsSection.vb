@@ -43,15 +43,14 @@ Public Class StopeItemAdjacentRingSettingsSection
         chkShowAdjacentRingName.DataBindings.Add(New Binding("Checked", _settings, "ShowAdjacentRingNtCoordinate", True, DataSourceUpdateMode.OnPropertyChanged))
         chkShowAdjacentRingName.DataBindings.Add(New Binding("Enabled", _settings, "ShowThisOnThisViewType", True, DataSourceUpdateMode.OnPropertyChanged))
 
-        ' Both views use the same position enum. They differ only in where a new row is added: Top
-        ' for plan view, Bottom for long section.
+        ' Both views use the same position enum, shown with its first text.
         If _viewType = ViewType.PlanView Then
             cmbAdjacentRingName.Initialize(
                 GetType(AdjacentRingsReportItemDisplaySettings.RingIdPosition), longSectionSettings.PositionAdjacentRingId,
-                NewRowAddStyle.Top)
+                0)
         ElseIf _viewType = ViewType.LongSection Then
             cmbAdjacentRingName.Initialize(
-GetType(AdjacentRingsReportItemDisplaySettings.RingIdPosition), longSectionSettings.PositionAdjacentRingId, NewRowAddStyle.Bottom)
+GetType(AdjacentRingsReportItemDisplaySettings.RingIdPosition), longSectionSettings.PositionAdjacentRingId, 0)
         End If
 
         chkShowReferenceLine.DataBindings.Clear()
@@ -106,7 +105,7 @@ GetType(AdjacentRingsReportItemDisplaySettings.RingIdPosition), longSectionSetti
     ''' SelectedEnumValue in code does not raise this event.
     ''' </summary>
     Private Sub cmbAdjacentRingName_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles cmbAdjacentRingName.SelectionChangeCommitted
-        CType(_settings, AdjacentRingsReportItemDisplaySettings).PositionAdjacentRingId = CType(CInt(cmbAdjacentRingName.SelectedEnumValue),
+        CType(_settings, AdjacentRingsReportItemDisplaySettings).PositionAdjacentRingId = CType(cmbAdjacentRingName.SelectedEnumValue,
                                                                                                 AdjacentRingsReportItemDisplaySettings.RingIdPosition)
     End Sub
 

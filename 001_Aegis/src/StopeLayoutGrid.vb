@@ -606,7 +606,7 @@ Public Class StopeLayoutGrid
     ''' The CSV copy uses a semicolon separator. The Excel copy uses a tab.
     ''' </summary>
     Private Sub btn_copy_csv_Click(a As Object, b As EventArgs) Handles btn_copy.CopyCSVClick
-        Dim copy As String = SuperGridControl1.PrimaryGrid.CopyCellsToString(True, ";"c)
+        Dim copy As String = SuperGridControl1.PrimaryGrid.CopyCellsToString(True, separator:=";"c)
         My.Computer.Clipboard.SetText(copy)
     End Sub
 

@@ -49,7 +49,7 @@ Public Class StopeLayoutGrid_BindingRow : Implements ComponentModel.INotifyPrope
   ''' </summary>
   Public ReadOnly Property ReadOnlyProperties As List(Of String) Implements CalteNor.IContainReadonlyProperties.ReadOnlyProperties
     Get
-      If ConfigurationStrings.Disable_Grid_Editing Then Return Nothing
+      If My.Settings.Disable_Grid_Editing Then Return Nothing
       Dim result As New List(Of String)({})
       ' Any one of locked holes, a linked blast or surveyed holes locks all six geometry fields
       ' together. Name and OrderedIndex are never put in this list.
@@ -242,7 +242,7 @@ Public Class StopeLayoutGrid_BindingRow : Implements ComponentModel.INotifyPrope
   ''' are not touched here.
   ''' </summary>
   Public Sub RefreshValues()
-    If Not ConfigurationStrings.Disable_Grid_Editing Then Return
+    If Not My.Settings.Disable_Grid_Editing Then Return
     UpdateNameValue(If(Me.AssociatedRingEntity Is Nothing, String.Empty, Me.AssociatedRingEntity.Id))
 
     UpdateAzimuthValue(If(Me.AssociatedRingEntity Is Nothing, Double.NaN, Me.AssociatedRingEntity.Azimuth))

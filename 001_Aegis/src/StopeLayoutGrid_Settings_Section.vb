@@ -97,19 +97,19 @@ Partial Public Class StopeLayoutGrid_Settings_Section
     End Sub
 
     Private Sub CBO_burden_next_UNITS_Selected_IndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbo_burden_next_units.SelectedIndexChanged
-        _settings.ColumnBurdenNextUnit = cbo_burden_next_units.SelectedEnumValue
+        _settings.ColumnBurdenNextUnit = Convert.ToInt32(cbo_burden_next_units.SelectedEnumValue)
     End Sub
 
     Private Sub CBO_burden_previous_UNITS_Selected_IndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbo_burden_previous_units.SelectedIndexChanged
-        _settings.ColumnBurdenPreviousUnit = cbo_burden_previous_units.SelectedEnumValue
+        _settings.ColumnBurdenPreviousUnit = Convert.ToInt32(cbo_burden_previous_units.SelectedEnumValue)
     End Sub
 
     Private Sub cbo_dist_end_rl_units_Selected_IndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbo_dist_end_rl_units.SelectedIndexChanged
-        _settings.ColumnDistanceEndReferenceLineUnit = cbo_dist_end_rl_units.SelectedEnumValue
+        _settings.ColumnDistanceEndReferenceLineUnit = Convert.ToInt32(cbo_dist_end_rl_units.SelectedEnumValue)
     End Sub
 
     Private Sub cbo_dist_start_rl_units_Selected_IndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbo_dist_start_rl_units.SelectedIndexChanged
-        _settings.ColumnDistanceStartReferenceLineUnit = cbo_dist_start_rl_units.SelectedEnumValue
+        _settings.ColumnDistanceStartReferenceLineUnit = Convert.ToInt32(cbo_dist_start_rl_units.SelectedEnumValue)
     End Sub
 
 

@@ -11,6 +11,12 @@ Public MustInherit Class StrengthVariationAbstractWrapper
     Inherits AbstractRowUnitObject
     Implements ICopyRowData
 
+    ''' <summary>A row with its label and the group it is shown under.</summary>
+    Protected Sub New(name As String, group As String)
+        _name = name
+        _group = group
+    End Sub
+
     Public Const PI_NAME As String = NameOf(Name)
 
     Public ReadOnly Property Name As String

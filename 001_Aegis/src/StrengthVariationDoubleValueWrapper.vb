@@ -4,6 +4,10 @@ Public Class StrengthVariationDoubleValueWrapper
 
     Inherits StrengthVariationAbstractWrapper
 
+    Public Sub New(name As String, group As String)
+        MyBase.New(name, group)
+    End Sub
+
     Private _minus30Value As Double
     Private _minus15Value As Double
     Private _meanValue As Double

@@ -264,7 +264,7 @@ Partial Public Class StrengthVariationGrid : Inherits StromaGrid : Implements IP
         End Set
     End Property
 
-    Public Property DisplayBaseUnits As Boolean Implements IDisplayDecimals.DisplayBaseUnits
+    Public Property DisplayBaseUnits As Boolean
         Get
             Return Controller.DisplayBaseUnits
         End Get
@@ -315,7 +315,7 @@ Partial Public Class StrengthVariationGrid : Inherits StromaGrid : Implements IP
     Public Sub CopyExcelFormattedTable()
         ' Tab-separated text pastes into separate spreadsheet columns. Clipboard.SetText
         ' throws if the text is Nothing or empty, and it needs an STA thread.
-        Clipboard.SetText(PrimaryGrid.CopyCellsToString(False, ControlChars.Tab))
+        Clipboard.SetText(PrimaryGrid.CopyCellsToString(False, separator:=ControlChars.Tab))
     End Sub
 
 #End Region
@@ -392,52 +392,52 @@ Partial Public Class StrengthVariationGrid : Inherits StromaGrid : Implements IP
     Private Sub DoInitializeColumns()
 
         Dim valueColumn As New GridColumn(My.Resources.UI_Strings.str_Value1) With {
-            .DataPropertyName = PropName.Value1,
+            .DataPropertyName = StrengthVariationAbstractWrapper.PI_NAME,
             .ReadOnly = True,
             .AutoSizeMode = ColumnAutoSizeMode.Fill
         }
 
         Dim unitsColumn As New GridColumn(My.Resources.UI_Strings.str_Units1) With {
-            .DataPropertyName = PropName.Units1,
-            .EditorType = GetType(UnitComboboxEditorControl),
+            .DataPropertyName = AbstractRowUnitObject.PI_DISPLAY_UNIT,
+            .EditorType = GetType(RowUnitSelectionEditControl),
             .AutoSizeMode = ColumnAutoSizeMode.None,
             .Width = 120
         }
 
-        Dim minimumColumn As New GridColumn(DataItemTypes.Minimum) With {
-            .DataPropertyName = PropName.Minimum,
+        Dim minimumColumn As New GridColumn(My.Resources.UI_Strings.str_Minimum) With {
+            .DataPropertyName = StrengthVariationAbstractWrapper.PI_MINUS_30,
             .ReadOnly = True
         }
 
-        Dim maximumColumn As New GridColumn(DataItemTypes.Maximum) With {
-            .DataPropertyName = PropName.Maximum,
+        Dim maximumColumn As New GridColumn(My.Resources.UI_Strings.str_Maximum) With {
+            .DataPropertyName = StrengthVariationAbstractWrapper.PI_PLUS_30,
             .ReadOnly = True
         }
 
         ' Mean
         Dim meanColumn As New GridColumn(My.Resources.UI_Strings.str_Mean) With {
-            .DataPropertyName = PropName.Mean,
+            .DataPropertyName = StrengthVariationAbstractWrapper.PI_MEAN,
             .ReadOnly = True
         }
 
-        Dim lowerColumn As New GridColumn(DataItemTypes.Lower) With {
-            .DataPropertyName = PropName.Lower,
+        Dim lowerColumn As New GridColumn(My.Resources.UI_Strings.str_Lower_Limit) With {
+            .DataPropertyName = StrengthVariationAbstractWrapper.PI_MINUS_15,
             .ReadOnly = True
         }
 
-        Dim upperColumn As New GridColumn(DataItemTypes.Upper) With {
-            .DataPropertyName = PropName.Upper,
+        Dim upperColumn As New GridColumn(My.Resources.UI_Strings.str_Upper_Limit) With {
+            .DataPropertyName = StrengthVariationAbstractWrapper.PI_PLUS_15,
             .ReadOnly = True
         }
 
         Dim commentsColumn As New GridColumn(My.Resources.UI_Strings.str_Comments) With {
-            .DataPropertyName = PropName.Comments,
+            .DataPropertyName = StrengthVariationAbstractWrapper.PI_COMMENTS,
             .AutoSizeMode = ColumnAutoSizeMode.AllCells,
             .MinimumWidth = 120
         }
 
         Dim groupColumn As New GridColumn(My.Resources.UI_Strings.str_Group) With {
-            .DataPropertyName = PropName.GroupColumnName,
+            .DataPropertyName = StrengthVariationAbstractWrapper.PI_GROUP,
             .AutoSizeMode = ColumnAutoSizeMode.AllCells,
             .MinimumWidth = 120,
             .Visible = False
@@ -463,7 +463,7 @@ Partial Public Class StrengthVariationGrid : Inherits StromaGrid : Implements IP
         'Groups
         If ShowGroups Then
             ' Rows are grouped by each wrapper's Group text, which UpdateGroups sets.
-            PrimaryGrid.SetGroup(groupColumn, SortDirection.None)
+            PrimaryGrid.SetGroup(groupColumn)
             PrimaryGrid.AutoExpandSetGroup = True
         End If
 

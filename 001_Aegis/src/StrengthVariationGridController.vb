@@ -410,7 +410,7 @@ Public Class StrengthVariationGridController
     ''' This setter has no equality guard. Every assignment rebuilds all converters and resets the
     ''' display units, even when the value is unchanged.
     ''' </summary>
-    Public Property DisplayBaseUnits As Boolean Implements CalteNor.IDisplayDecimals.DisplayBaseUnits
+    Public Property DisplayBaseUnits As Boolean
         Get
             Return _DisplayBaseUnits
         End Get

@@ -8,6 +8,10 @@ Imports UUBase.Extensions
 Public Class StrengthVariationPatternValueWrapper
     Inherits StrengthVariationAbstractWrapper
 
+    Public Sub New(name As String, group As String)
+        MyBase.New(name, group)
+    End Sub
+
     ''' <summary>
     ''' All five values are replaced together and then reformatted at once. A row never mixes old
     ''' and new strength levels.
@@ -31,11 +35,11 @@ Public Class StrengthVariationPatternValueWrapper
     Public Overrides Sub UpdateDisplayedValues()
         ' Spacing goes into placeholder {0} and burden into {1} of STR_BurdenSpacing. Keep this
         ' order in step with the format string and the copy methods.
-        _minus30 = If(_minus30Value Is Nothing, String.Empty, String.Format(STR_BurdenSpacing, _minus30Value.EquivalentSpacing.FormatDecimal(Me), _minus30Value.EquivalentBurden.FormatDecimal(Me)))
-        _minus15 = If(_minus15Value Is Nothing, String.Empty, String.Format(STR_BurdenSpacing, _minus15Value.EquivalentSpacing.FormatDecimal(Me), _minus15Value.EquivalentBurden.FormatDecimal(Me)))
-        _mean = If(_meanValue Is Nothing, String.Empty, String.Format(STR_BurdenSpacing, _meanValue.EquivalentSpacing.FormatDecimal(Me), _meanValue.EquivalentBurden.FormatDecimal(Me)))
-        _plus15 = If(_plus15Value Is Nothing, String.Empty, String.Format(STR_BurdenSpacing, _plus15Value.EquivalentSpacing.FormatDecimal(Me), _plus15Value.EquivalentBurden.FormatDecimal(Me)))
-        _plus30 = If(_plus30Value Is Nothing, String.Empty, String.Format(STR_BurdenSpacing, _plus30Value.EquivalentSpacing.FormatDecimal(Me), _plus30Value.EquivalentBurden.FormatDecimal(Me)))
+        _minus30 = If(_minus30Value Is Nothing, String.Empty, String.Format(My.Resources.UI_Strings.STR_BurdenSpacing, _minus30Value.EquivalentSpacing.FormatDecimal(Me), _minus30Value.EquivalentBurden.FormatDecimal(Me)))
+        _minus15 = If(_minus15Value Is Nothing, String.Empty, String.Format(My.Resources.UI_Strings.STR_BurdenSpacing, _minus15Value.EquivalentSpacing.FormatDecimal(Me), _minus15Value.EquivalentBurden.FormatDecimal(Me)))
+        _mean = If(_meanValue Is Nothing, String.Empty, String.Format(My.Resources.UI_Strings.STR_BurdenSpacing, _meanValue.EquivalentSpacing.FormatDecimal(Me), _meanValue.EquivalentBurden.FormatDecimal(Me)))
+        _plus15 = If(_plus15Value Is Nothing, String.Empty, String.Format(My.Resources.UI_Strings.STR_BurdenSpacing, _plus15Value.EquivalentSpacing.FormatDecimal(Me), _plus15Value.EquivalentBurden.FormatDecimal(Me)))
+        _plus30 = If(_plus30Value Is Nothing, String.Empty, String.Format(My.Resources.UI_Strings.STR_BurdenSpacing, _plus30Value.EquivalentSpacing.FormatDecimal(Me), _plus30Value.EquivalentBurden.FormatDecimal(Me)))
         ' Notifications are raised only after all five strings are rebuilt, so a handler reading
         ' any column sees the finished row.
         OnPropertyChanged(PI_MINUS_30)
@@ -48,23 +52,23 @@ Public Class StrengthVariationPatternValueWrapper
     Protected Overrides Function GetMinus30String(delimiter As Char) As String
         ' The clipboard text is formatted with the explicit UnitConverter and DisplayUnit, the
         ' same unit whose name CopyRowData writes beside the values.
-        Return If(_minus30Value Is Nothing, String.Empty, String.Format(STR_BurdenSpacing, _minus30Value.EquivalentSpacing.FormatDecimal(UnitConverter, DisplayUnit), _minus30Value.EquivalentBurden.FormatDecimal(UnitConverter, DisplayUnit)))
+        Return If(_minus30Value Is Nothing, String.Empty, String.Format(My.Resources.UI_Strings.STR_BurdenSpacing, _minus30Value.EquivalentSpacing.FormatDecimal(UnitConverter, DisplayUnit), _minus30Value.EquivalentBurden.FormatDecimal(UnitConverter, DisplayUnit)))
     End Function
 
     Protected Overrides Function GetMinus15String(delimiter As Char) As String
-        Return If(_minus15Value Is Nothing, String.Empty, String.Format(STR_BurdenSpacing, _minus15Value.EquivalentSpacing.FormatDecimal(UnitConverter, DisplayUnit), _minus15Value.EquivalentBurden.FormatDecimal(UnitConverter, DisplayUnit)))
+        Return If(_minus15Value Is Nothing, String.Empty, String.Format(My.Resources.UI_Strings.STR_BurdenSpacing, _minus15Value.EquivalentSpacing.FormatDecimal(UnitConverter, DisplayUnit), _minus15Value.EquivalentBurden.FormatDecimal(UnitConverter, DisplayUnit)))
     End Function
 
     Protected Overrides Function GetMeanString(delimiter As Char) As String
-        Return If(_meanValue Is Nothing, String.Empty, String.Format(STR_BurdenSpacing, _meanValue.EquivalentSpacing.FormatDecimal(UnitConverter, DisplayUnit), _meanValue.EquivalentBurden.FormatDecimal(UnitConverter, DisplayUnit)))
+        Return If(_meanValue Is Nothing, String.Empty, String.Format(My.Resources.UI_Strings.STR_BurdenSpacing, _meanValue.EquivalentSpacing.FormatDecimal(UnitConverter, DisplayUnit), _meanValue.EquivalentBurden.FormatDecimal(UnitConverter, DisplayUnit)))
     End Function
 
     Protected Overrides Function GetPlus15String(delimiter As Char) As String
-        Return If(_plus15Value Is Nothing, String.Empty, String.Format(STR_BurdenSpacing, _plus15Value.EquivalentSpacing.FormatDecimal(UnitConverter, DisplayUnit), _plus15Value.EquivalentBurden.FormatDecimal(UnitConverter, DisplayUnit)))
+        Return If(_plus15Value Is Nothing, String.Empty, String.Format(My.Resources.UI_Strings.STR_BurdenSpacing, _plus15Value.EquivalentSpacing.FormatDecimal(UnitConverter, DisplayUnit), _plus15Value.EquivalentBurden.FormatDecimal(UnitConverter, DisplayUnit)))
     End Function
 
     Protected Overrides Function GetPlus30String(delimiter As Char) As String
-        Return If(_plus30Value Is Nothing, String.Empty, String.Format(STR_BurdenSpacing, _plus30Value.EquivalentSpacing.FormatDecimal(UnitConverter, DisplayUnit), _plus30Value.EquivalentBurden.FormatDecimal(UnitConverter, DisplayUnit)))
+        Return If(_plus30Value Is Nothing, String.Empty, String.Format(My.Resources.UI_Strings.STR_BurdenSpacing, _plus30Value.EquivalentSpacing.FormatDecimal(UnitConverter, DisplayUnit), _plus30Value.EquivalentBurden.FormatDecimal(UnitConverter, DisplayUnit)))
     End Function
 
 

@@ -57,7 +57,7 @@ Partial Class SurveyedHolesManualImportGrid
         Me.AwesomeSupergrid1.PrimaryGrid.NoRowsText = resources.GetString("AwesomeSupergrid1.PrimaryGrid.NoRowsText")
         Me.AwesomeSupergrid1.PrimaryGrid.NullString = resources.GetString("AwesomeSupergrid1.PrimaryGrid.NullString")
         Me.AwesomeSupergrid1.PrimaryGrid.Title.Text = resources.GetString("AwesomeSupergrid1.PrimaryGrid.Title.Text")
-        Me.AwesomeSupergrid1.Units = CalteNor.AwesomeGridEnumerations.GridUnits.ProjectUnits
+        Me.AwesomeSupergrid1.Units = CalteNor.AwesomeGridEnumerations.GridUnits.Project
         '
         'Bar1
         '

@@ -252,18 +252,18 @@ Partial Public Class SurveyedHoles_FileImportForm2
         wireframes.Expanded = True
         root.add(wireframes)
 
-        Dim voids As New MeshCollectionTreeNode(My.Resources.UI_Strings.str_Voids, MeshCollectionTreeNode.MeshCollectionType.Voids_Not_Drilled)
+        Dim voids As New MeshCollectionTreeNode(My.Resources.UI_Strings.str_Voids, MeshCollectionTreeNode.MeshCollectionType.Void)
         For Each aegisMesh In aovs
             voids.add(New MeshNode(aegisMesh, Nothing))
         Next
         wireframes.add(voids)
-        Dim stopeLimits As New MeshCollectionTreeNode(My.Resources.UI_Strings.str_Stope_Limits, MeshCollectionTreeNode.MeshCollectionType.StopeLimits)
+        Dim stopeLimits As New MeshCollectionTreeNode(My.Resources.UI_Strings.str_Stope_Limits, MeshCollectionTreeNode.MeshCollectionType.StopeBoundary)
         For Each aegisMesh2 In aovu
             stopeLimits.add(New MeshNode(aegisMesh2, Nothing))
         Next
         wireframes.add(stopeLimits)
 
-        Dim oreContacts As New MeshCollectionTreeNode(My.Resources.UI_Strings.str_Ore_Contacts_and_Stope_Shapes, MeshCollectionTreeNode.MeshCollectionType.StopeLimits)
+        Dim oreContacts As New MeshCollectionTreeNode(My.Resources.UI_Strings.str_Ore_Contacts_and_Stope_Shapes, MeshCollectionTreeNode.MeshCollectionType.Contact)
         For Each aegisMesh3 In aovt
             oreContacts.add(New MeshNode(aegisMesh3, Nothing))
         Next

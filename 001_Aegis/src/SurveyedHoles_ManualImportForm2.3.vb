@@ -153,19 +153,19 @@ Partial Public Class SurveyedHoles_ManualImportForm2
         ' loose meshes.
         controlRoot.Add(planned_node)
 
-        node_meshes_planned = New MeshCollectionTreeNode(My.Resources.UI_Strings.str_Voids, MeshCollectionTreeNode.MeshCollectionType.Void_Pits)
+        node_meshes_planned = New MeshCollectionTreeNode(My.Resources.UI_Strings.str_Voids, MeshCollectionTreeNode.MeshCollectionType.Void)
         For Each mesh As AegisMesh In mesh_collectionPitsPlanned
             node_meshes_planned.Add(New MeshNode(mesh, Nothing))
         Next
         planned_node.Add(node_meshes_planned)
 
-        stope_limit_node = New MeshCollectionTreeNode(My.Resources.UI_Strings.str_Stope_Limits, MeshCollectionTreeNode.MeshCollectionType.Stope_Limits)
+        stope_limit_node = New MeshCollectionTreeNode(My.Resources.UI_Strings.str_Stope_Limits, MeshCollectionTreeNode.MeshCollectionType.StopeBoundary)
         For Each mesh As AegisMesh In mesh_collectionChargeBlocks
             stope_limit_node.Add(New MeshNode(mesh, Nothing))
         Next
         planned_node.Add(stope_limit_node)
 
-        node_meshes_keyGeological = New MeshCollectionTreeNode(My.Resources.UI_Strings.str_Ore_Contacts_and_Stope_Shapes, MeshCollectionTreeNode.MeshCollectionType.Stope_Limits)
+        node_meshes_keyGeological = New MeshCollectionTreeNode(My.Resources.UI_Strings.str_Ore_Contacts_and_Stope_Shapes, MeshCollectionTreeNode.MeshCollectionType.Contact)
         For Each mesh As AegisMesh In mesh_collectionKeyGeological
             node_meshes_keyGeological.Add(New MeshNode(mesh, Nothing))
         Next

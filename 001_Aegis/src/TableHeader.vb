@@ -307,7 +307,7 @@ Public MustInherit Class TableHeader
          Return Me._roundingProvider.RoundToString(val)
       End If
 
-      Return My.Resources.UI_Strings.str_N_A
+      Return My.Resources.UI_Strings.str_NA
    End Function
 
    ''' <summary>
@@ -364,7 +364,7 @@ Public MustInherit Class TableHeader
       If Not Double.IsNaN(val) Then
          val_string = Me._roundingProvider.RoundToString(val)
       Else
-         val_string = My.Resources.UI_Strings.str_N_A
+         val_string = My.Resources.UI_Strings.str_NA
       End If
 
       Return String.Format("{0}{1}", val_string, If(Me._unitPostfix = TableHeader.PostfixOptions.Values, getCustomUnits(projectIsBaseUnits), String.Empty))
@@ -390,12 +390,12 @@ Public MustInherit Class TableHeader
          If Not Double.IsNaN(val) Then
             val_string = roundingProvider.RoundToString(val)
          Else
-            val_string = My.Resources.UI_Strings.str_N_A
+            val_string = My.Resources.UI_Strings.str_NA
          End If
 
          Return String.Format("{0}{1}", val_string, If(Me._unitPostfix = TableHeader.PostfixOptions.Values, getCustomUnits(projectIsBaseUnits), String.Empty))
       Else
-         Return My.Resources.UI_Strings.str_N_A
+         Return My.Resources.UI_Strings.str_NA
       End If
    End Function
 
@@ -437,7 +437,7 @@ Public MustInherit Class TableHeader
    Private Function getCustomUnits(projectIsBaseUnits As Boolean) As String
       If Me._unitConverter Is Nothing Then
          Return String.Empty
-      ElseIf Me._Units = UnitType.None OrElse (Me._Units = UnitType.Project AndAlso projectIsBaseUnits) Then
+      ElseIf Me._Units = UnitType.Metric OrElse (Me._Units = UnitType.Project AndAlso projectIsBaseUnits) Then
          Return Me._unitConverter.BaseUnit
       Else
          Return Me._unitConverter.TargetUnit
@@ -445,7 +445,7 @@ Public MustInherit Class TableHeader
    End Function
 
    Public Function NeedsConversion(projectIsBaseUnits As Boolean) As Boolean
-      Return _Units <> UnitType.None AndAlso (_Units <> UnitType.Project OrElse Not projectIsBaseUnits)
+      Return _Units <> UnitType.Metric AndAlso (_Units <> UnitType.Project OrElse Not projectIsBaseUnits)
    End Function
 
    ''' <summary>
@@ -455,7 +455,7 @@ Public MustInherit Class TableHeader
    Public Overridable Function convert(value As Double, projectIsBaseUnits As Boolean) As Double
       If _unitConverter Is Nothing Then
          Return Double.NaN
-      ElseIf _Units = UnitType.None OrElse (_Units = UnitType.Project AndAlso projectIsBaseUnits) Then
+      ElseIf _Units = UnitType.Metric OrElse (_Units = UnitType.Project AndAlso projectIsBaseUnits) Then
          Return value
       Else
          Return _unitConverter.ConvertFromBase(value)
@@ -465,7 +465,7 @@ Public MustInherit Class TableHeader
    Public Overridable Function ConvertToBase(value As Double, projectIsMetric as Boolean) as Double
       If _unitConverter Is Nothing Then
          Return Double.NaN
-      ElseIf _Units = UnitType.None OrElse (_Units = UnitType.Project AndAlso projectIsMetric) Then
+      ElseIf _Units = UnitType.Metric OrElse (_Units = UnitType.Project AndAlso projectIsMetric) Then
          Return value
       Else
          Return _unitConverter.ConvertToBase(value)
@@ -480,7 +480,7 @@ Public MustInherit Class TableHeader
    Public Function convert(values As List(Of Double), projectIsBaseUnits As Boolean) As List(Of Double)
       If _unitConverter Is Nothing Then
          Return New List(Of Double)
-      ElseIf _Units = UnitType.None OrElse (_Units = UnitType.Project AndAlso projectIsBaseUnits) Then
+      ElseIf _Units = UnitType.Metric OrElse (_Units = UnitType.Project AndAlso projectIsBaseUnits) Then
          Return values
       Else
          Dim l As New List(Of Double)
@@ -498,7 +498,7 @@ Public MustInherit Class TableHeader
    ''' would be True.
    ''' </summary>
    Public Function convert(value As Double, unit_converter As UnitConverter, projectIsBaseUnits As Boolean) As Double
-      If _Units = UnitType.None OrElse (_Units = UnitType.Project AndAlso projectIsBaseUnits) Then
+      If _Units = UnitType.Metric OrElse (_Units = UnitType.Project AndAlso projectIsBaseUnits) Then
          Return value
       Else
          Return unit_converter.ConvertFromBase(value)
@@ -672,7 +672,7 @@ Public MustInherit Class TableHeader
    ''' than written in a format it cannot read.
    ''' </summary>
    Public Overridable Sub writeToStream(outputStream As Stream, saveAsReleaseVersion As Version)
-      If saveAsReleaseVersion = Version.RELEASE_2023_1 Then
+      If saveAsReleaseVersion = calmeZo.Aegis.Base.Version.Aegis_2023_1 Then
          WriteVersion(6, outputStream, saveAsReleaseVersion)
          Exit Sub
       End If
@@ -691,7 +691,7 @@ Public MustInherit Class TableHeader
    ''' </summary>
    Protected Function CurrencyFormatterHelper(value As Double) As String
       If Double.IsNaN(value) Then
-         Return My.Resources.UI_Strings.str_N_A
+         Return My.Resources.UI_Strings.str_NA
       Else
          Dim val As Double
 

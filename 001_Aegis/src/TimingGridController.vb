@@ -229,7 +229,7 @@ Public Class TimingGridController
         Select Case e.PropertyName
             ' The row type depends on the level of detail, so the rows are rebuilt before the
             ' column flags are raised.
-            Case PI_DISPLAY_SETTINGS__levelOfDetail
+            Case TimingGridSettings.PI_LEVEL_DETAIL
 
                 RefreshBinding()
 
@@ -237,7 +237,7 @@ Public Class TimingGridController
                 OnPropertyChanged(PI_SHOW_PRIMING_POINT_COLUMN)
 
             ' Changing units only raises the unit flags; the rows are not rebuilt.
-            Case PI_DISPLAY_SETTINGS__units
+            Case TimingGridSettings.PI_UNITS
 
                 OnPropertyChanged(PI_IS_UNITS_METRIC)
                 OnPropertyChanged(PI_IS_UNITS_IMPERIAL)
@@ -251,10 +251,10 @@ Public Class TimingGridController
 
     Private Sub _interactionObject_PrimingPointPropertyChanged(sender As Object, e As PropertyChangedEventArgs)
 
-        ' The changed priming point is not looked up, so every row raises TimingTriggerTime and
+        ' The changed priming point is not looked up, so every row raises its delay and
         ' refreshes.
         For Each row In Rows
-            row.OnPropertyChanged(TimingTriggerTime)
+            row.OnPropertyChanged(TimingGridRow.PI_DELAY)
             row.RefreshRow()
         Next
 

@@ -41,6 +41,14 @@ Public MustInherit Class TimingGridRow
 
     End Sub
 
+    ''' <summary>A row linked to the ring's hole, and to its charge and priming point where the row stands for them.</summary>
+    Protected Sub New(ringEntity As RingEntity, hole As Hole, charge As Charge, primingPoint As PrimingPoint)
+        _ringEntity = ringEntity
+        _hole = hole
+        _charge = charge
+        _primerPoint = primingPoint
+    End Sub
+
     'Each row in the grid may be linked to a specific hole, charge and primer point
     Protected _ringEntity As RingEntity
     Public ReadOnly Property AssociatedRingEntity As RingEntity

@@ -7,6 +7,11 @@ Imports UUBase.Common.Math
 ''' </summary>
 Public Class TimingGridRowCharge
     Inherits TimingGridRow
+
+    Public Sub New(ringEntity As RingEntity, hole As Hole, charge As Charge)
+        MyBase.New(ringEntity, hole, charge, Nothing)
+    End Sub
+
     Public Overrides ReadOnly Property Unavailable As Boolean
         Get
             ' A charge with no priming points cannot be timed, so it counts as unavailable.

@@ -6,6 +6,11 @@ Imports calmeZo.Utilities.Strings
 ''' </summary>
 Public Class TimingGridRowHole
     Inherits TimingGridRow
+
+    Public Sub New(ringEntity As RingEntity, hole As Hole)
+        MyBase.New(ringEntity, hole, Nothing, Nothing)
+    End Sub
+
     ''' <summary>
     ''' A row is unavailable when the hole is missing, has no charges, or has charges with no
     ''' primers.
@@ -38,7 +43,7 @@ Public Class TimingGridRowHole
                     Next
                     OnDelayChangeRequested(primers, delayValue)
                 End If
-                OnPropertyChanged(NamesOf.PropNameDelay)
+                OnPropertyChanged(PI_DELAY)
             End If
         End Set
     End Property
@@ -60,7 +65,7 @@ Public Class TimingGridRowHole
                     Next
                     OnDelayNumberChangeRequested(primers, num)
                 End If
-                OnPropertyChanged(NamesOf.PropNameDelay)
+                OnPropertyChanged(PI_DELAY)
             End If
         End Set
     End Property

@@ -8,6 +8,11 @@ Imports UUBase.Extensions
 ''' </summary>
 Public Class TimingGridRowPrimingPoint
     Inherits TimingGridRow
+
+    Public Sub New(ringEntity As RingEntity, hole As Hole, charge As Charge, primingPoint As PrimingPoint)
+        MyBase.New(ringEntity, hole, charge, primingPoint)
+    End Sub
+
     Public Overrides ReadOnly Property Unavailable As Boolean
         Get
             ' A priming point detached from any charge cannot be timed.

@@ -8,6 +8,12 @@ Public Class TimingGridSettingsSection
 
 #Region " Constructor "
 
+    ''' <summary>The timing grid's page of the timing manager's options, with the program's settings.</summary>
+    Public Sub New(ByVal global_settings As GlobalSettings, ByVal settings As TimingGridSettings)
+        Me.New(settings)
+        _global = global_settings
+    End Sub
+
     Public Sub New(ByVal settings As TimingGridSettings)
         InitializeComponent()
         ' Must be set before setupUI and setupBindings, which both read it. setupUI reads Units
@@ -29,7 +35,7 @@ Public Class TimingGridSettingsSection
         node_general.Tag = tab_general
 
 
-        cbo_units.ExcludedEnums = (New [Enum]() {GridUnits.inch_32}).ToList()
+        cbo_units.ExcludedEnums = (New [Enum]() {}).ToList()
 
 
         Me.cbo_units.Initialize(GetType(CalteNor.AwesomeGridEnumerations.GridUnits), Me._settings.Units, 0)
@@ -89,12 +95,12 @@ Public Class TimingGridSettingsSection
 #Region " Bindings subs "
 
     Private Sub cbo_units_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
-        Dim units As GridUnits = CType(CInt(cbo_units.SelectedEnumValue), GridUnits)
+        Dim units As GridUnits = CType(cbo_units.SelectedEnumValue, GridUnits)
         _settings.Units = units
     End Sub
 
     Private Sub cbo_hole_drawing_mode_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
-        Dim levelOfDetail As TimingGridSettings.GridLevelDetail = CType(CInt(cbo_hole_drawing_mode.SelectedEnumValue), TimingGridSettings.GridLevelDetail)
+        Dim levelOfDetail As TimingGridSettings.GridLevelDetail = CType(cbo_hole_drawing_mode.SelectedEnumValue, TimingGridSettings.GridLevelDetail)
         _settings.LevelOfDetail = levelOfDetail
     End Sub
 

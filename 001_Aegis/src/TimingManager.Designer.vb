@@ -263,7 +263,7 @@ Partial Class TimingManager
         AxisDisplaySettings1.ShowMajorGridLines = True
         AxisDisplaySettings1.ShowMinorGridLines = True
         AxisDisplaySettings1.StepSize = 0.5R
-        AxisDisplaySettings1.TextAlignment = CalteNor.GDIHelper.TextAlignmentOptions.Aligned
+        AxisDisplaySettings1.TextAlignment = GDIHelper.TextAlignmentOptions.Aligned
         AxisDisplaySettings1.TextOffsetAlongLine = 0
         AxisDisplaySettings1.TextOffsetFromLine = 0
         GridDisplaySettings1.XAxisDisplaySettings = AxisDisplaySettings1
@@ -296,7 +296,7 @@ Partial Class TimingManager
         AxisDisplaySettings2.ShowMajorGridLines = True
         AxisDisplaySettings2.ShowMinorGridLines = True
         AxisDisplaySettings2.StepSize = 0.5R
-        AxisDisplaySettings2.TextAlignment = CalteNor.GDIHelper.TextAlignmentOptions.Aligned
+        AxisDisplaySettings2.TextAlignment = GDIHelper.TextAlignmentOptions.Aligned
         AxisDisplaySettings2.TextOffsetAlongLine = 0
         AxisDisplaySettings2.TextOffsetFromLine = 0
         GridDisplaySettings1.YAxisDisplaySettings = AxisDisplaySettings2
@@ -329,7 +329,7 @@ Partial Class TimingManager
         AxisDisplaySettings3.ShowMajorGridLines = True
         AxisDisplaySettings3.ShowMinorGridLines = True
         AxisDisplaySettings3.StepSize = 0.5R
-        AxisDisplaySettings3.TextAlignment = CalteNor.GDIHelper.TextAlignmentOptions.Aligned
+        AxisDisplaySettings3.TextAlignment = GDIHelper.TextAlignmentOptions.Aligned
         AxisDisplaySettings3.TextOffsetAlongLine = 0
         AxisDisplaySettings3.TextOffsetFromLine = 0
         GridDisplaySettings1.ZAxisDisplaySettings = AxisDisplaySettings3

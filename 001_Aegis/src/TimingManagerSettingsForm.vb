@@ -28,6 +28,16 @@ Partial Public Class TimingManagerSettingsForm
     End Function
 #End Region
     Private _settings As TimingManagerSettings
+
+    ''' <summary>The timing manager's options: the grid's page and the view's page.</summary>
+    Public Sub New(ByVal gs As GlobalSettings, ByVal settings As TimingManagerSettings, ByVal gridSection As TimingGridSettingsSection, ByVal sceneSection As TimingSceneSettingsSection)
+        MyBase.New(gs)
+        InitializeComponent()
+        _settings = settings
+        _subSections.Add(gridSection)
+        _subSections.Add(sceneSection)
+        AddControls()
+    End Sub
     Private Sub btn_save_to_defaults_pp_Click(sender As Object, e As EventArgs) Handles btn_save_to_defaults.Click
         If (_global Is Nothing) Then Return
         If (_settings Is Nothing) Then Return

@@ -11,6 +11,21 @@ Imports UUBase.Common.Math.Units
 Partial Public Class TimingSceneSettingsSection
     Inherits AbstractTreeBasedOptionsSection
 
+    ''' <summary>The timing view's page of the timing manager's options, on the view settings given.</summary>
+    Public Sub New(global_settings As GlobalSettings, settings As TimingViewSettings)
+        MyBase.New(global_settings, settings)
+        InitializeComponent()
+        _section_data = settings
+        InitializeSettingsEditors()
+        UpdateDataBindings()
+    End Sub
+
+    Private ReadOnly Property Settings As TimingViewSettings
+        Get
+            Return _section_data
+        End Get
+    End Property
+
     ''' <summary>
     ''' Fills the enum combos, attaches change handlers to both the combos and the settings objects,
     ''' maps tree nodes to tabs, and sets up the numeric editors.
@@ -32,16 +47,16 @@ Partial Public Class TimingSceneSettingsSection
         AddHandler cbo_hole_explosive_drawing.SelectedIndexChanged, AddressOf cbo_hole_explosive_drawing_SelectedIndexChanged
         ' The ring marker combo follows the same order: its value is set first and its handler is
         ' attached after.
-        cbo_how_to_calc_ring_markers.Initialize(GetType(RingMarkerPositionSettings.MarkerCalculationMode), Settings.RingMarkerPositionSettings.HowToCalculateRingMarker, 0)
+        cbo_how_to_calc_ring_markers.Initialize(GetType(RingMarkerScreenElementSettings.RingMarkerLengthType), Settings.RingMarkerPositionSettings.HowToCalculateRingMarker, 0)
 
-        AddHandler cbo_how_to_calc_ring_markers.SelectedIndexChanged, AddressOf cbo_how_to_calc_ring_markers_SelectedIndexChanged
+        AddHandler cbo_how_to_calc_ring_markers.SelectedIndexChanged, AddressOf cbo_how_to_calc_ring_markers_Changed
         ' These subscriptions go to the sub-objects held by Settings at this moment. If any of
         ' those objects is later replaced, the new one is not watched by this section.
-        AddHandler Settings.HolePositionSettings.PropertyChanged, AddressOf HolePositionSettings_PropertyChanged
-        AddHandler Settings.RingMarkerPositionSettings.PropertyChanged, AddressOf RingMarkerPositionSettings_PropertyChanged
-        AddHandler Settings.HoleDrawingSettings.PropertyChanged, AddressOf HoleDrawingSettings_PropertyChanged
-        AddHandler Settings.HoleDrawingSettings.ColorHolesByExplosiveSettings.PropertyChanged, AddressOf ColorHolesByExplosiveSettings_PropertyChanged
-        AddHandler Settings.HolesLabelsStyle.PropertyChanged, AddressOf HolesLabelsStyle_PropertyChanged
+        AddHandler Settings.HolePositionSettings.PropertyChanged, AddressOf OnHolePositionSettingsChanged
+        AddHandler Settings.RingMarkerPositionSettings.PropertyChanged, AddressOf OnRingMarkerSettingsChanged
+        AddHandler Settings.HoleDrawingSettings.PropertyChanged, AddressOf OnHoleDrawingSettingsChanged
+        AddHandler Settings.HoleDrawingSettings.ColorHolesByExplosiveSettings.PropertyChanged, AddressOf OnExplosiveDrawingSettingsChanged
+        AddHandler Settings.HolesLabelsStyle.PropertyChanged, AddressOf OnLabelsStyleChanged
 
         ' Each tree node's Tag holds the tab it opens. The root node and node_general both open
         ' the overlays tab.
@@ -53,14 +68,14 @@ Partial Public Class TimingSceneSettingsSection
         node_grid.Tag = tab_grid
         node_postion_mode.Tag = tab_position_mode
 
-        dui_ring_marker_fixed_width.IsInputReadOnly = Settings.RingMarkerPositionSettings.HowToCalculateRingMarker <> RingMarkerPositionSettings.MarkerCalculationMode.FixedLineLength
+        dui_ring_marker_fixed_width.IsInputReadOnly = Settings.RingMarkerPositionSettings.HowToCalculateRingMarker <> RingMarkerScreenElementSettings.RingMarkerLengthType.Fixed
         ControlExtensions.Initialize(dui_ring_marker_fixed_width, New LengthConverter(1), 1, 3, _global.ActiveProject.Metric, 2)
         ControlExtensions.Initialize(dui_enabled_hole_color_opacity, New PercentConverter(Percent.Unit.Percent), 0, 0)
         lbl_fixed_marker_length.Enabled = Not dui_ring_marker_fixed_width.IsInputReadOnly
 
         ' Fills in the position-mode information for the stored mode once at start. The combo
         ' handler only writes the setting.
-        UpdateHolePositionModeInfo(Settings.HolePositionSettings.HolePositionMode)
+        upd_gui(Settings.HolePositionSettings.HolePositionMode)
     End Sub
 
     ''' <summary>
@@ -79,7 +94,7 @@ Partial Public Class TimingSceneSettingsSection
         If Settings IsNot Nothing Then panel_viewport_info.DataBindings.Add(New NegateBinding("Visible", Settings, "IsEditable"))
 
         dui_ring_marker_fixed_width.DataBindings.Clear()
-        If Settings IsNot Nothing Then dui_ring_marker_fixed_width.DataBindings.Add(New Binding("Value", Settings.RingMarkerPositionSettings, "FixedLineLength", True, DataSourceUpdateMode.OnPropertyChanged))
+        If Settings IsNot Nothing Then dui_ring_marker_fixed_width.DataBindings.Add(New Binding("Value", Settings.RingMarkerPositionSettings, RingMarkerScreenElementSettings.PI_FIXED_RING_MARKER_LENGTH, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_enabled_hole_color_opacity.DataBindings.Clear()
         ' IsInputReadOnly is the negation of ActiveHolesDisplayMode, so the opacity value can be
         ' edited only while that mode is on.
@@ -238,8 +253,6 @@ Partial Public Class TimingSceneSettingsSection
     End Sub
 
     Private Sub cbo_hole_explosive_drawing_SelectedIndexChanged(sender As Object, e As EventArgs)
-        ' The setting stores the enum's integer value rather than the enum itself, so the selected
-        ' value is converted with CInt.
-        Settings.HoleDrawingSettings.ColorHolesByExplosiveSettings.ExplosiveHoleDrawingMode = CInt(cbo_hole_explosive_drawing.SelectedEnumValue)
+        Settings.HoleDrawingSettings.ColorHolesByExplosiveSettings.ExplosiveHoleDrawingMode = CType(cbo_hole_explosive_drawing.SelectedEnumValue, RingsetHolesColoredByExplosiveDrawingSettings.HoleDrawStyle)
     End Sub
 End Class

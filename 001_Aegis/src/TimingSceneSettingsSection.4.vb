@@ -1,18 +1,16 @@
 Partial Public Class TimingSceneSettingsSection
     Inherits AbstractTreeBasedOptionsSection
 
-    Private avum As TimingViewSettings
-
     Private Sub cbo_how_to_calc_ring_markers_Changed(ByVal a As Object, ByVal b As System.EventArgs)
 
         ' The model is updated before the input states, so the Select below reads the value that
         ' was just stored.
-        avum.RingMarkerPositionSettings.HowToCalculateRingMarker = cbo_how_to_calc_ring_markers.SelectedEnumValue
+        Settings.RingMarkerPositionSettings.HowToCalculateRingMarker = cbo_how_to_calc_ring_markers.SelectedEnumValue
 
         ' The fixed width can be edited only in FixedWidth mode; every other mode makes it
         ' read-only.
-        Select Case avum.RingMarkerPositionSettings.HowToCalculateRingMarker
-            Case RingMarkerScreenElementSettings.RingMarkerLengthType.FixedWidth
+        Select Case Settings.RingMarkerPositionSettings.HowToCalculateRingMarker
+            Case RingMarkerScreenElementSettings.RingMarkerLengthType.Fixed
                 dui_ring_marker_fixed_width.IsInputReadOnly = False
 
             Case Else
@@ -51,18 +49,18 @@ Partial Public Class TimingSceneSettingsSection
 
         ' Only a change to the position mode is mirrored into the combo; every other property
         ' change on these settings is ignored.
-        If e.PropertyName = avum.holes_positioning_settings.PropertyName(Function(c) c.HolePositionMode) Then
+        If e.PropertyName = HolesPositioningSettings.PI_HOLE_POSITION_MODE Then
 
             ' The handler is detached while the combo is set from the model, so this programmatic
             ' change is not treated as a user choice and written straight back into the settings.
-            RemoveHandler cbo_hole_position_mode.SelectedIndexChanged, AddressOf avuq
-            cbo_hole_position_mode.SelectedEnumValue = avum.HolePositionSettings.HolePositionMode
+            RemoveHandler cbo_hole_position_mode.SelectedIndexChanged, AddressOf cbo_hole_position_mode_SelectedIndexChanged
+            cbo_hole_position_mode.SelectedEnumValue = Settings.HolePositionSettings.HolePositionMode
 
             ' The relative-holes inputs are refreshed here because the handler that normally
             ' follows a combo change is detached at this point.
-            Call upd_gui(avum.HolePositionSettings.HolePositionMode)
+            Call upd_gui(Settings.HolePositionSettings.HolePositionMode)
 
-            AddHandler cbo_hole_position_mode.SelectedIndexChanged, AddressOf avuq
+            AddHandler cbo_hole_position_mode.SelectedIndexChanged, AddressOf cbo_hole_position_mode_SelectedIndexChanged
 
         End If
 
@@ -70,12 +68,12 @@ Partial Public Class TimingSceneSettingsSection
 
     Private Sub OnRingMarkerSettingsChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs)
 
-        If e.PropertyName = avum.RingMarkerPositionSettings.PropertyName(Function(c) c.HowToCalculateRingMarker) Then
+        If e.PropertyName = RingMarkerScreenElementSettings.PI_HOW_TO_CALC_RING_MARKER Then
 
             ' The same detach-set-reattach pattern keeps the model and the combo from echoing each
             ' other's changes.
             RemoveHandler cbo_how_to_calc_ring_markers.SelectedIndexChanged, AddressOf cbo_how_to_calc_ring_markers_Changed
-            cbo_how_to_calc_ring_markers.SelectedEnumValue = avum.RingMarkerPositionSettings.HowToCalculateRingMarker
+            cbo_how_to_calc_ring_markers.SelectedEnumValue = Settings.RingMarkerPositionSettings.HowToCalculateRingMarker
             AddHandler cbo_how_to_calc_ring_markers.SelectedIndexChanged, AddressOf cbo_how_to_calc_ring_markers_Changed
         End If
 
@@ -83,11 +81,11 @@ Partial Public Class TimingSceneSettingsSection
 
     Private Sub OnHoleDrawingSettingsChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs)
 
-        If e.PropertyName = avum.HoleDrawingSettings.PropertyName(Function(c) c.SelectedHoleDrawingMode) Then
+        If e.PropertyName = RingsetHolesDisplaySettings.PI_SELECTED_HOLE_DRAWING_MODE Then
 
-            RemoveHandler cbo_hole_drawing_mode.SelectedIndexChanged, AddressOf avur
-            cbo_hole_drawing_mode.SelectedEnumValue = avum.HoleDrawingSettings.SelectedHoleDrawingMode
-            AddHandler cbo_hole_drawing_mode.SelectedIndexChanged, AddressOf avur
+            RemoveHandler cbo_hole_drawing_mode.SelectedIndexChanged, AddressOf cbo_hole_drawing_mode_SelectedIndexChanged
+            cbo_hole_drawing_mode.SelectedEnumValue = Settings.HoleDrawingSettings.SelectedHoleDrawingMode
+            AddHandler cbo_hole_drawing_mode.SelectedIndexChanged, AddressOf cbo_hole_drawing_mode_SelectedIndexChanged
 
         End If
 
@@ -95,12 +93,12 @@ Partial Public Class TimingSceneSettingsSection
 
     Private Sub OnExplosiveDrawingSettingsChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs)
 
-        If e.PropertyName = avum.HoleDrawingSettings.ColorHolesByExplosiveSettings.PropertyName(Function(c) c.ExplosiveHoleDrawingMode) Then
+        If e.PropertyName = RingsetHolesColoredByExplosiveDrawingSettings.PI_AVAILABLE_HOLE_DRAWING_MODE Then
 
-            RemoveHandler cbo_hole_explosive_drawing.SelectedIndexChanged, AddressOf avuu
+            RemoveHandler cbo_hole_explosive_drawing.SelectedIndexChanged, AddressOf cbo_hole_explosive_drawing_SelectedIndexChanged
 
-            cbo_hole_explosive_drawing.SelectedEnumValue = avum.HoleDrawingSettings.ColorHolesByExplosiveSettings.ExplosiveHoleDrawingMode
-            AddHandler cbo_hole_explosive_drawing.SelectedIndexChanged, AddressOf avuu
+            cbo_hole_explosive_drawing.SelectedEnumValue = Settings.HoleDrawingSettings.ColorHolesByExplosiveSettings.ExplosiveHoleDrawingMode
+            AddHandler cbo_hole_explosive_drawing.SelectedIndexChanged, AddressOf cbo_hole_explosive_drawing_SelectedIndexChanged
 
         End If
 
@@ -112,21 +110,21 @@ Partial Public Class TimingSceneSettingsSection
         ' one label combo.
         Select Case True
 
-            Case e.PropertyName = avum.HolesLabelsStyle.PropertyName(Function(c) c.HoleLabelPosition)
+            Case e.PropertyName = RingsetHoleTimingLabelDisplayStyle.PI_HOLE_LABEL_POSITION
 
-                RemoveHandler cbo_hole_label_position.SelectedIndexChanged, AddressOf avus
+                RemoveHandler cbo_hole_label_position.SelectedIndexChanged, AddressOf cbo_hole_label_position_SelectedIndexChanged
 
-                cbo_hole_label_position.SelectedEnumValue = avum.HolesLabelsStyle.HoleLabelPosition
+                cbo_hole_label_position.SelectedEnumValue = Settings.HolesLabelsStyle.HoleLabelPosition
 
-                AddHandler cbo_hole_label_position.SelectedIndexChanged, AddressOf avus
+                AddHandler cbo_hole_label_position.SelectedIndexChanged, AddressOf cbo_hole_label_position_SelectedIndexChanged
 
-            Case e.PropertyName = avum.HolesLabelsStyle.PropertyName(Function(c) c.DelayLabelPosition)
+            Case e.PropertyName = RingsetHoleTimingLabelDisplayStyle.PI_DELAY_LABEL_POSITION
 
-                RemoveHandler cbo_delay_label_position.SelectedIndexChanged, AddressOf avut
+                RemoveHandler cbo_delay_label_position.SelectedIndexChanged, AddressOf cbo_delay_label_position_SelectedIndexChanged
 
-                cbo_delay_label_position.SelectedEnumValue = avum.HolesLabelsStyle.DelayLabelPosition
+                cbo_delay_label_position.SelectedEnumValue = Settings.HolesLabelsStyle.DelayLabelPosition
 
-                AddHandler cbo_delay_label_position.SelectedIndexChanged, AddressOf avut
+                AddHandler cbo_delay_label_position.SelectedIndexChanged, AddressOf cbo_delay_label_position_SelectedIndexChanged
 
         End Select
 

@@ -19,6 +19,12 @@ Public Class PointAssetGroupNode
 
     Private ReadOnly _project As Project
 
+    ''' <summary>The node of the project's point assets of the group named.</summary>
+    Public Sub New(groupName As String, project As Project)
+        MyBase.New(groupName)
+        _project = project
+    End Sub
+
     Public Shared ReadOnly GroupCommand As String
     Public Shared ReadOnly UngroupCommand As String
 
@@ -231,8 +237,8 @@ Public Class PointAssetNode
 
     Public Overrides ReadOnly Property Status As StatusTypes
         Get
-            ' A single point always reports an Unknown status.
-            Return StatusTypes.Unknown
+            ' A single point always reports no status.
+            Return StatusTypes.NoStatus
         End Get
     End Property
 
@@ -341,7 +347,7 @@ Public Class ScalarFieldEntityNode
     Public Overrides ReadOnly Property [Status] As StatusTypes
         Get
             ' A field always reports an OK status.
-            Return StatusTypes.OK
+            Return StatusTypes.OkStatus
         End Get
     End Property
 

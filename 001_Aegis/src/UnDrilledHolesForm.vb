@@ -104,20 +104,19 @@ Public Class UnDrilledHolesForm
         meshesContainer.Expanded = True
         projectRoot.add(meshesContainer)
 
-        Dim voidsContainer As New ProjectTree.NodeClass.MeshCollectionTreeNode(My.Resources.UI_Strings.str_Voids, ProjectTree.NodeClass.MeshCollectionTreeNode.MeshCollectionType.Voids)
+        Dim voidsContainer As New ProjectTree.NodeClass.MeshCollectionTreeNode(My.Resources.UI_Strings.str_Voids, ProjectTree.NodeClass.MeshCollectionTreeNode.MeshCollectionType.Void)
         For Each mesh In sourceVoids
             voidsContainer.add(New MeshNode(mesh, Nothing))
         Next
         meshesContainer.add(voidsContainer)
 
-        ' Stope limits share the WeakMeshes collection type with the contacts folder.
-        Dim slopesContainer As New ProjectTree.NodeClass.MeshCollectionTreeNode(My.Resources.UI_Strings.str_Stope_Limits, ProjectTree.NodeClass.MeshCollectionTreeNode.MeshCollectionType.WeakMeshes)
+        Dim slopesContainer As New ProjectTree.NodeClass.MeshCollectionTreeNode(My.Resources.UI_Strings.str_Stope_Limits, ProjectTree.NodeClass.MeshCollectionTreeNode.MeshCollectionType.StopeBoundary)
         For Each mesh In sourceSlopes
             slopesContainer.add(New MeshNode(mesh, Nothing))
         Next
         meshesContainer.add(slopesContainer)
 
-        Dim contactsContainer As New ProjectTree.NodeClass.MeshCollectionTreeNode(My.Resources.UI_Strings.str_Ore_Contacts_and_Stope_Shapes, ProjectTree.NodeClass.MeshCollectionTreeNode.MeshCollectionType.WeakMeshes)
+        Dim contactsContainer As New ProjectTree.NodeClass.MeshCollectionTreeNode(My.Resources.UI_Strings.str_Ore_Contacts_and_Stope_Shapes, ProjectTree.NodeClass.MeshCollectionTreeNode.MeshCollectionType.Contact)
         For Each mesh In sourceContacts
             contactsContainer.add(New MeshNode(mesh, Nothing))
         Next

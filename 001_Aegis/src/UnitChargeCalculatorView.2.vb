@@ -28,23 +28,23 @@ Partial Public Class UnitChargeCalculatorView
         ControlExtensions.Initialize({dui_ideal_detonation_velocity, dui_pwave, dui_swave, dui_crack_velocity, dui_vod_at_charge_diameter}, New VelocityConverter(Velocity.Unit.feetPerSecond), Velocity.Unit.feetPerSecond, Velocity.Unit.metersPerSecond, DisplayBaseUnits, 3)
 
         With dui_bulk_internal_energy
-            .Initialize(New BulkEnergyConverter(BulkEnergy.Unit.BtupoundPerCubicFoot), BulkEnergy.Unit.BtupoundPerCubicFoot, BulkEnergy.Unit.kilojoulesPerCubicMeter, DisplayBaseUnits, 2)
+            ControlExtensions.Initialize(dui_bulk_internal_energy, New BulkEnergyConverter(BulkEnergy.Unit.BtupoundPerCubicFoot), BulkEnergy.Unit.BtupoundPerCubicFoot, BulkEnergy.Unit.kilojoulesPerCubicMeter, DisplayBaseUnits, 2)
         End With
 
         With dui_time_to_free_face2
-            .Initialize(New TimeConverter(Time.Unit.milliseconds), Time.Unit.milliseconds, 2)
+            ControlExtensions.Initialize(dui_time_to_free_face2, New TimeConverter(Time.Unit.milliseconds), Time.Unit.milliseconds, 2)
         End With
 
         With dui_unit_charge_volume2
-            .Initialize(New VolumeConverter(Volume.Unit.cubic_feet), Volume.Unit.cubic_feet, Volume.Unit.cubic_meters, DisplayBaseUnits, 2)
+            ControlExtensions.Initialize(dui_unit_charge_volume2, New VolumeConverter(Volume.Unit.cubic_feet), Volume.Unit.cubic_feet, Volume.Unit.cubic_meters, DisplayBaseUnits, 2)
         End With
 
         With dui_unit_charge_weight2
-            .Initialize(New WeightConverter(Weight.Unit.pound), Weight.Unit.pound, Weight.Unit.kilogram, DisplayBaseUnits, 2)
+            ControlExtensions.Initialize(dui_unit_charge_weight2, New WeightConverter(Weight.Unit.pound), Weight.Unit.pound, Weight.Unit.kilogram, DisplayBaseUnits, 2)
         End With
 
         With dui_unit_charge_energy2
-            .Initialize(New EnergyConverter(Energy.Unit.inchPoundForces), Energy.Unit.inchPoundForces, Energy.Unit.footPoundForces, DisplayBaseUnits, 2)
+            ControlExtensions.Initialize(dui_unit_charge_energy2, New EnergyConverter(Energy.Unit.inchPoundForces), Energy.Unit.inchPoundForces, Energy.Unit.footPoundForces, DisplayBaseUnits, 2)
         End With
 
         ControlExtensions.Initialize({dui_internal_surface_area}, New AreaConverter(Area.Unit.squareInches, Area.Unit.squareFeet), Area.Unit.squareInches, Area.Unit.squareFeet, DisplayBaseUnits, 2)
@@ -149,7 +149,7 @@ Partial Public Class UnitChargeCalculatorView
         ' together: feet when base units are displayed, otherwise meters.
         Me.UnitChargeFigure1.LengthTargetUnit = If(DisplayBaseUnits, Length.Unit.feet, Length.Unit.meters)
         ResetUnits()
-        ShowUnitSelectors(btn_options.ShowUnitSelectors)
+        ShowUnitSelectors(Me, btn_options.ShowUnitSelectors)
 
         ' The Control unit type leaves the combo boxes' current unit setting as it is. Otherwise
         ' they show base units for Imperial, or for Standard when DisplayBaseUnits is set.
@@ -162,19 +162,19 @@ Partial Public Class UnitChargeCalculatorView
     End Sub
 
     Private Sub btn_options_ShowTrailingZerosCheckedChanged(sender As Object, e As EventArgs) Handles btn_options.ShowTrailingZerosCheckedChanged
-        ShowTrailingZeros(btn_options.ShowTrailingZeroesChecked)
+        ShowTrailingZeros(Me, btn_options.ShowTrailingZeroesChecked)
     End Sub
 
     Private Sub DecreaseDecimalPlaces_Click(sender As Object, e As EventArgs)
         ' The controller owns the digit count and its limits, so its value is read back rather
         ' than computed here.
         Controller.DecreaseDecimalDigits()
-        ChangeNumberOfDecimals(Controller.NumDecimalDigits)
+        ChangeNumberOfDecimals(Me, Controller.NumDecimalDigits)
     End Sub
 
     Private Sub IncreaseDecimalPlaces_Click(sender As Object, e As EventArgs) Handles btn_increase_digits.Click
         Controller.IncreaseDecimalDigits()
-        ChangeNumberOfDecimals(Controller.NumDecimalDigits)
+        ChangeNumberOfDecimals(Me, Controller.NumDecimalDigits)
     End Sub
 
     Private Sub CopyAsTSV_Click(sender As Object, e As EventArgs) Handles btn_copy.Click, btn_copy.CopyExcelClick

@@ -38,6 +38,28 @@ Partial Public Class UnitChargeCalculatorView
         End Get
     End Property
 
+    ''' <summary>The unit charge calculator on the workbook's page: units, lists, events and bindings set up.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        ResetUnits()
+        WireUpControls()
+        BindElementsToController()
+    End Sub
+
+    ''' <summary>The figure follows each new calculation.</summary>
+    Private Sub CalculationsUpdated(sender As Object, e As EventArgs)
+        Dim pWave As Double = If(Controller.SelectedRock Is Nothing, 0, Controller.SelectedRock.PWaveVelocity)
+        Dim vod As Double = If(Controller.LoadedExplosive Is Nothing, 0, Controller.LoadedExplosive.DetonationVelocity)
+        UnitChargeFigure1.UpdateValues(pWave, vod, Controller.Burden, Controller.UnitChargeValues.UnitChargeLength, Controller.AcceptableSonicRange)
+    End Sub
+
+    ''' <summary>The buttons whose handlers no Handles clause joins.</summary>
+    Private Sub WireUpControlEvents()
+        AddHandler btn_open_explosive.Click, AddressOf OpenExplosivesView_Click
+        AddHandler btn_decrease_digits.Click, AddressOf DecreaseDecimalPlaces_Click
+    End Sub
+
     Private Sub BindElementsToController()
         
         #Region "Numeric Inputs"
@@ -48,73 +70,73 @@ Partial Public Class UnitChargeCalculatorView
         Me.DataBindings.Clear()
         ' The panel's own display-unit setting follows the controller. Formatting is off here
         ' because the value is passed through as is, while the numeric inputs below have it on.
-        Me.DataBindings.Add(New Binding(My.Resources._DisplayBaseUnits, Controller, Controller.PropName_DisplayBaseUnits, False, DataSourceUpdateMode.OnPropertyChanged))
+        Me.DataBindings.Add(New Binding(My.Resources._DisplayBaseUnits, _global.ActiveProject, Project.METRIC_PROPERTY_IDENTIFIER, False, DataSourceUpdateMode.OnPropertyChanged))
 
 
         dui_hole_diameter.DataBindings.Clear()
         ' OnPropertyChanged pushes each edit to the controller as soon as the value changes, not
         ' when the input loses focus. This lets the results refresh while the user types.
-        dui_hole_diameter.DataBindings.Add(New Binding(My.Resources.Value, Controller, Controller.PropName_HoleDiameter, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_hole_diameter.DataBindings.Add(New Binding(My.Resources.Value, Controller, UnitChargeLengthController.PI_HOLE_DIAMETER, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_current_pattern_burden.DataBindings.Clear()
-        dui_current_pattern_burden.DataBindings.Add(New Binding(My.Resources.Value, Controller, Controller.PropName_PatternBurden, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_current_pattern_burden.DataBindings.Add(New Binding(My.Resources.Value, Controller, UnitChargeLengthController.PI_BURDEN, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_charge_diameter.DataBindings.Clear()
         ' This binds to the object that ExplosiveProperties returns at this moment. If the
         ' controller later replaces that object instead of changing its properties, this method
         ' must run again or the inputs will keep showing the old instance.
-        dui_charge_diameter.DataBindings.Add(New Binding(My.Resources.Value, Controller.ExplosiveProperties, Explosive.Diameter, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_charge_diameter.DataBindings.Add(New Binding(My.Resources.Value, Controller.ExplosiveProperties, ExplosiveReadonlyController.PI_CHARGE_DIAMETER, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_vod_at_charge_diameter.DataBindings.Clear()
-        dui_vod_at_charge_diameter.DataBindings.Add(New Binding(My.Resources.Value, Controller.ExplosiveProperties, Explosive.VODCD, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_vod_at_charge_diameter.DataBindings.Add(New Binding(My.Resources.Value, Controller.ExplosiveProperties, ExplosiveReadonlyController.PI_VOD_AT_CHARGE_DIAMETER, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_charge_density.DataBindings.Clear()
-        dui_charge_density.DataBindings.Add(New Binding(My.Resources.Value, Controller.ExplosiveProperties, Explosive.Density, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_charge_density.DataBindings.Add(New Binding(My.Resources.Value, Controller.ExplosiveProperties, ExplosiveReadonlyController.PI_CHARGE_DENSITY, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_ideal_detonation_velocity.DataBindings.Clear()
-        dui_ideal_detonation_velocity.DataBindings.Add(New Binding(My.Resources.Value, Controller.ExplosiveProperties, Explosive.VOD, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_ideal_detonation_velocity.DataBindings.Add(New Binding(My.Resources.Value, Controller.ExplosiveProperties, ExplosiveReadonlyController.PI_IDEAL_DETONATION_VELOCITY, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_bulk_internal_energy.DataBindings.Clear()
-        dui_bulk_internal_energy.DataBindings.Add(New Binding(My.Resources.Value, Controller.ExplosiveProperties, Explosive.SpecificEnergy, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_bulk_internal_energy.DataBindings.Add(New Binding(My.Resources.Value, Controller.ExplosiveProperties, ExplosiveReadonlyController.PI_BULK_INTERNAL_ENERGY, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_pwave.DataBindings.Clear()
         ' These rock bindings are tied to the current SelectedRockProperties instance, with the
         ' same rebinding rule as the explosive properties.
-        dui_pwave.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, Rock.VsDyn, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_pwave.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, RockReadonlyController.PI_PWAVE, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_swave.DataBindings.Clear()
-        dui_swave.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, Rock.VpDyn, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_swave.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, RockReadonlyController.PI_SWAVE, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_crack_velocity.DataBindings.Clear()
-        dui_crack_velocity.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, Rock.vC, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_crack_velocity.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, RockReadonlyController.PI_CRACK_VELOCITY, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_rock_density.DataBindings.Clear()
-        dui_rock_density.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, Rock.Density, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_rock_density.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, RockReadonlyController.PI_DENSITY, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_dynamic_tensile_strength.DataBindings.Clear()
-        dui_dynamic_tensile_strength.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, Rock.SigmaTDyn, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_dynamic_tensile_strength.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, RockReadonlyController.PI_DYNAMIC_TENSILE_STRENGTH, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_dynamic_compressive_strength.DataBindings.Clear()
-        dui_dynamic_compressive_strength.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, Rock.SigmaCDyn, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_dynamic_compressive_strength.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, RockReadonlyController.PI_DYNAMIC_COMPRESSIVE_STRENGTH, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_static_tensile_strength.DataBindings.Clear()
-        dui_static_tensile_strength.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, Rock.SigmaT, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_static_tensile_strength.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, RockReadonlyController.PI_STATIC_TENSILE_STRENGTH, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_static_compressive_strength.DataBindings.Clear()
-        dui_static_compressive_strength.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, Rock.SigmaC, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_static_compressive_strength.DataBindings.Add(New Binding(My.Resources.Value, Controller.SelectedRockProperties, RockReadonlyController.PI_STATIC_COMPRESSIVE_STRENGTH, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_explosive_detonation_pressure.DataBindings.Clear()
-        dui_explosive_detonation_pressure.DataBindings.Add(New Binding(My.Resources.Value, Controller.ExplosiveProperties, Explosive.Pdet, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_explosive_detonation_pressure.DataBindings.Add(New Binding(My.Resources.Value, Controller.ExplosiveProperties, ExplosiveReadonlyController.PI_DETONATION_PRESSURE, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_thermochemical_pressure.DataBindings.Clear()
-        dui_thermochemical_pressure.DataBindings.Add(New Binding(My.Resources.Value, Controller.ExplosiveProperties, Explosive.Pgas, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_thermochemical_pressure.DataBindings.Add(New Binding(My.Resources.Value, Controller.ExplosiveProperties, ExplosiveReadonlyController.PI_THERMOCHEMICAL_PRESSURE, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_time_to_free_face2.DataBindings.Clear()
         ' The calculated results come from UnitChargeValues. Their bindings only see changes that
         ' instance raises, so the same rebinding rule applies if the controller swaps it.
-        dui_time_to_free_face2.DataBindings.Add(New Binding(My.Resources.Value, Controller.UnitChargeValues, Charge.TimeToFreeFace, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_time_to_free_face2.DataBindings.Add(New Binding(My.Resources.Value, Controller.UnitChargeValues, UnitChargeCalculatedValues.PI_TIME_TO_FREE_FACE, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_unit_charge_length2.DataBindings.Clear()
-        dui_unit_charge_length2.DataBindings.Add(New Binding(My.Resources.Value, Controller.UnitChargeValues, Charge.Length, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_unit_charge_length2.DataBindings.Add(New Binding(My.Resources.Value, Controller.UnitChargeValues, UnitChargeCalculatedValues.PI_UNIT_CHARGE_LENGTH, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_unit_charge_volume2.DataBindings.Clear()
-        dui_unit_charge_volume2.DataBindings.Add(New Binding(My.Resources.Value, Controller.UnitChargeValues, Charge.Volume, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_unit_charge_volume2.DataBindings.Add(New Binding(My.Resources.Value, Controller.UnitChargeValues, UnitChargeCalculatedValues.PI_UNIT_CHARGE_VOLUME, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_unit_charge_weight2.DataBindings.Clear()
-        dui_unit_charge_weight2.DataBindings.Add(New Binding(My.Resources.Value, Controller.UnitChargeValues, Charge.Weight, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_unit_charge_weight2.DataBindings.Add(New Binding(My.Resources.Value, Controller.UnitChargeValues, UnitChargeCalculatedValues.PI_UNIT_CHARGE_WEIGHT, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_unit_charge_energy2.DataBindings.Clear()
-        dui_unit_charge_energy2.DataBindings.Add(New Binding(My.Resources.Value, Controller.UnitChargeValues, Charge.Energy, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_unit_charge_energy2.DataBindings.Add(New Binding(My.Resources.Value, Controller.UnitChargeValues, UnitChargeCalculatedValues.PI_UNIT_CHARGE_ENERGY, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_internal_surface_area.DataBindings.Clear()
-        dui_internal_surface_area.DataBindings.Add(New Binding(My.Resources.Value, Controller.UnitChargeValues, Charge.InternalSurfaceArea, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_internal_surface_area.DataBindings.Add(New Binding(My.Resources.Value, Controller.UnitChargeValues, UnitChargeCalculatedValues.PI_UNIT_CHARGE_INTERNAL_AREA, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_impulse_force.DataBindings.Clear()
-        dui_impulse_force.DataBindings.Add(New Binding(My.Resources.Value, Controller.UnitChargeValues, Charge.ImpulseForce, True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_impulse_force.DataBindings.Add(New Binding(My.Resources.Value, Controller.UnitChargeValues, UnitChargeCalculatedValues.PI_UNIT_CHARGE_IMPULSE, True, DataSourceUpdateMode.OnPropertyChanged))
         #End Region
 
         #Region "Other inputs"
         rtb_comments.DataBindings.Clear()
         ' The comments box binds through a CalculationComment property rather than Value, so the
         ' rich textbox must expose a property by that name.
-        rtb_comments.DataBindings.Add(New Binding(My.Resources.CalculationComment, Controller, Controller.PropName_CalculationComments, True, DataSourceUpdateMode.OnPropertyChanged))
+        rtb_comments.DataBindings.Add(New Binding(My.Resources.CalculationComment, Controller, UnitChargeLengthController.PI_COMMENTS, True, DataSourceUpdateMode.OnPropertyChanged))
         #End Region
 
     End Sub

@@ -39,7 +39,7 @@ Public Class UnitChargeLengthController
         End Get
 
         Set(value As Double)
-            If DoubleHelper.DoubleEquals(_burden, value) Then Return
+            If value.EffectivelyEquals(_burden) Then Return
 
             _burden = value
             UpdateCalculations()
@@ -56,7 +56,7 @@ Public Class UnitChargeLengthController
         End Get
 
         Set(value As Double)
-            If DoubleHelper.DoubleEquals(_acceptableSonicRange, value) Then
+            If value.EffectivelyEquals(_acceptableSonicRange) Then
                 Return
             End If
 

@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class UnitConversionTest
-    Inherits calmeZo.Aegis.UI.Base.ChildFormSuperClass
+    Inherits ChildFormSuperClass
 
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _

@@ -76,7 +76,7 @@ Partial Public Class UnitSelectorColumnGrid
         For Each col As GridColumn In MyBase.PrimaryGrid.Columns
             If col.GetType() = GetType(ColumnDouble) Then
                 Dim colDouble = CType(col, ColumnDouble)
-                colDouble.DecimalDigits = Me.DisplayedDigits
+                colDouble.DisplayedDigits = Me.DisplayedDigits
                 colDouble.DisplayTrailingZeros = Me.DisplayTrailingZeros
             End If
         Next
@@ -137,7 +137,7 @@ Partial Public Class UnitSelectorColumnGrid
                     sel = New CylindricalScaledDistanceSelectorControl()
                 Case GetType(DensityConverter)
                     sel = New DensityUnitSelectorControl()
-                Case GetType(HyperbolicPowerFactorByVolumeConverter)
+                Case GetType(HyperbolicPowderFactorByVolumeConverter)
                     sel = New HyperbolicPowerFactorByVolumeUnitSelectorControl()
                 Case GetType(LinearMassDensityConverter)
                     sel = New LinearMassDensityUnitSelectorControl()
@@ -239,7 +239,7 @@ Partial Public Class UnitSelectorColumnGrid
     End Sub
 
     Private _displayBaseUnits As Boolean
-    Public Overrides Property DisplayBaseUnits As Boolean
+    Public Overrides Property DisplayBaseUnits As Boolean Implements IBaseOrTargetUnit.DisplayBaseUnits
         Get
             Return _displayBaseUnits
         End Get

@@ -217,7 +217,7 @@ Public Class VODParametersGrid
             If m_VODParams Is Nothing OrElse Not m_VODParams.Equals(newVal) Then
                 m_VODParams = newVal
                 UpdateVODParametersValues()
-                OnPropertyChanged(My.Resources.PropertyChangedStrings.Str_PropertyChanged)
+                OnPropertyChanged(PI_VOD_PARAMETERS)
             End If
         End Set
     End Property
@@ -244,7 +244,7 @@ Public Class VODParametersGrid
                     AddHandler m_VODBestFitParameters.ListChanged, AddressOf m_VODBestFitParameters_PropertyChanged
                 End If
                 UpdateBestFitValues()
-                OnPropertyChanged(My.Resources.PropertyChangedStrings.Str_PropertyChanged)
+                OnPropertyChanged(PI_BEST_FIT_PARAMETERS)
             End If
         End Set
     End Property

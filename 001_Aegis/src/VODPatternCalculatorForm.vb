@@ -136,15 +136,15 @@ Partial Public Class VODPatternCalculatorForm
         ' not happened yet.
         dui_density.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_LOADED_DENSITY, True, DataSourceUpdateMode.OnValidation))
         dui_rws.DataBindings.Clear()
-        dui_rws.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_RELATIVE_WEIGHT_STRENGTH, True, DataSourceUpdateMode.OnValidation))
+        dui_rws.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_WEIGHT_STRENGTH, True, DataSourceUpdateMode.OnValidation))
         dui_rbs.DataBindings.Clear()
-        dui_rbs.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_RELATIVE_BULK_STRENGTH, True, DataSourceUpdateMode.OnValidation))
+        dui_rbs.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_BULK_STRENGTH, True, DataSourceUpdateMode.OnValidation))
         dui_thermochemical_energy.DataBindings.Clear()
-        dui_thermochemical_energy.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_THERMO_CHEMICAL_ENERGY, True, DataSourceUpdateMode.OnValidation))
+        dui_thermochemical_energy.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_THERMOCHEMICAL_ENERGY, True, DataSourceUpdateMode.OnValidation))
         dui_design_charge_diameter.DataBindings.Clear()
         dui_design_charge_diameter.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_DESIGN_CHARGE_DIAMETER, True, DataSourceUpdateMode.OnValidation))
         dui_design_vod.DataBindings.Clear()
-        dui_design_vod.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_DESIGN_CHARGE_DIAMETER_VOD, True, DataSourceUpdateMode.OnValidation))
+        dui_design_vod.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_SAMPLE_VELOCITY, True, DataSourceUpdateMode.OnValidation))
         dui_design_dp.DataBindings.Clear()
         dui_design_dp.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_DETONATION_PRESSURE_DESIGN, True, DataSourceUpdateMode.OnValidation))
         dui_design_bie.DataBindings.Clear()
@@ -158,15 +158,15 @@ Partial Public Class VODPatternCalculatorForm
         dui_min_manufactured_diameter.DataBindings.Clear()
         dui_min_manufactured_diameter.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_CRITICAL_DIAMETER, True, DataSourceUpdateMode.OnValidation))
         dui_min_manufactured_vod.DataBindings.Clear()
-        dui_min_manufactured_vod.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_CRITICAL_DIAMETER_VOD, True, DataSourceUpdateMode.OnValidation))
+        dui_min_manufactured_vod.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_MINIMUM_DIAMETER_VOD, True, DataSourceUpdateMode.OnValidation))
         ' dui_design_re was cleared further up. Its binding is added here, and only the order
         ' differs from the others.
         dui_design_re.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_REACTION_EXTENT, True, DataSourceUpdateMode.OnValidation))
 
         dui_max_manufactured_diameter.DataBindings.Clear()
-        dui_max_manufactured_diameter.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_MAX_DIAMETER, True, DataSourceUpdateMode.OnValidation))
+        dui_max_manufactured_diameter.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_IDEAL_DIAMETER, True, DataSourceUpdateMode.OnValidation))
         dui_max_manufactured_vod.DataBindings.Clear()
-        dui_max_manufactured_vod.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_MAX_DIAMETER_VOD, True, DataSourceUpdateMode.OnValidation))
+        dui_max_manufactured_vod.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_MAXIMUM_DIAMETER_VOD, True, DataSourceUpdateMode.OnValidation))
     End Sub
 
     ''' <summary>
@@ -204,6 +204,23 @@ Partial Public Class VODPatternCalculatorForm
         CreateBindings()
     End Sub
 #End Region
+
+    ''' <summary>
+    ''' Gives the form and each of its controls the texts its resources hold for the current UI
+    ''' culture (the language chosen after the form was built).
+    ''' </summary>
+    Private Sub ApplyLocalizedResources()
+        Dim resources As New System.ComponentModel.ComponentResourceManager(GetType(VODPatternCalculatorForm))
+        resources.ApplyResources(Me, "$this")
+        ApplyLocalizedResources(resources, Controls)
+    End Sub
+
+    Private Shared Sub ApplyLocalizedResources(resources As System.ComponentModel.ComponentResourceManager, controls As Control.ControlCollection)
+        For Each child As Control In controls
+            If Not String.IsNullOrEmpty(child.Name) Then resources.ApplyResources(child, child.Name)
+            ApplyLocalizedResources(resources, child.Controls)
+        Next
+    End Sub
 
 #Region "Exports"
     ''' <summary>

@@ -44,7 +44,7 @@ Partial Class ViewportWithOptions
         Me.CadViewport.CancelContextMenuItemVisible = False
         Me.CadViewport.CursorAnnotation = Nothing
         Me.CadViewport.DisplayBaseUnits = True
-        Me.CadViewport.DisplayHints = UU_CAD.CADViewportControl.CADHintWindowDisplayStatus.CursorInformation
+        Me.CadViewport.DisplayHints = UU_CAD.CADViewportControl.CADHintWindowDisplayStatus.Full_CAD_Integration
         Me.CadViewport.DrawArrowHead = False
         Me.CadViewport.DrawSurface = True
         Me.CadViewport.ErrorMessage = Nothing

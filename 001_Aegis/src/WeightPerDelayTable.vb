@@ -15,6 +15,10 @@ Imports Version = calmeZo.Aegis.Base.Version
 Public Class WeightPerDelayTable
     Inherits CustomTableWithTotalsItem
 
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
     Public Overrides Sub LaunchEditor()
         ' The editor is looked up for the header collection type and edits _headers in place.
         Dim editor As UITypeEditor = DirectCast(TypeDescriptor.GetEditor(GetType(ObservableCollectionWithElementPropertyChanged(Of PerWeightPerDelayTableHeader)), GetType(UITypeEditor)), UITypeEditor)

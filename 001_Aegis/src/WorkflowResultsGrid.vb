@@ -169,7 +169,7 @@ Public Class WorkflowResultsGrid
                 .Statistic = My.Resources.UI_Strings.str_Break_Overlap_Burden,
                 .Range = My.Resources.UI_Strings.str_0_2_2_12
             }
-            breakOverlapBurdenRow.Value = If(breakOverlapBurdenSpacing.isNan, String.Empty, String.Format(My.Resources.UI_Strings.str_FormatX, breakOverlapBurdenSpacing.FormatDecimal(1, True)))
+            breakOverlapBurdenRow.Value = If(Double.IsNaN(breakOverlapBurdenSpacing), String.Empty, String.Format(My.Resources.UI_Strings.str_FormatX, breakOverlapBurdenSpacing.FormatDecimal(1, True)))
             breakOverlapBurdenRow.Pass = Condition(breakOverlapBurdenSpacing, 2.0, 12.0)
             breakOverlapBurdenRow.GaugeValue = GetGuageValue(breakOverlapBurdenSpacing, 2.0, 12.0)
 
@@ -178,7 +178,7 @@ Public Class WorkflowResultsGrid
                 .Statistic = My.Resources.UI_Strings.str_Break_Overlap_Spacing,
                 .Range = My.Resources.UI_Strings.str_0_2_2_12
             }
-            breakOverlapSpacingRow.Value = If(breakSpacingOverlap.isNan, String.Empty, String.Format(My.Resources.UI_Strings.str_FormatX, breakSpacingOverlap.FormatDecimal(1, True)))
+            breakOverlapSpacingRow.Value = If(Double.IsNaN(breakSpacingOverlap), String.Empty, String.Format(My.Resources.UI_Strings.str_FormatX, breakSpacingOverlap.FormatDecimal(1, True)))
             breakOverlapSpacingRow.Pass = Condition(breakSpacingOverlap, 2.0, 12.0)
             breakOverlapSpacingRow.GaugeValue = GetGuageValue(breakSpacingOverlap, 2.0, 12.0)
 
@@ -187,7 +187,7 @@ Public Class WorkflowResultsGrid
                 .Statistic = My.Resources.UI_Strings.str_Break_Angle,
                 .Range = My.Resources.UI_Strings.str_80_90
             }
-            breakAngleRow.Value = If(breakoutAngle.isNan, String.Empty, String.Format(My.Resources.UI_Strings.str_FormatDegs, breakoutAngle.FormatDecimal(2, True)))
+            breakAngleRow.Value = If(Double.IsNaN(breakoutAngle), String.Empty, String.Format(My.Resources.UI_Strings.str_FormatDegs, breakoutAngle.FormatDecimal(2, True)))
             breakAngleRow.Pass = Condition(breakoutAngle, 80.0, 90.0)
             breakAngleRow.GaugeValue = GetGuageValue(breakoutAngle, 80.0, 90.0)
 
@@ -195,8 +195,8 @@ Public Class WorkflowResultsGrid
             {
                 .Statistic = My.Resources.UI_Strings.str_Reflection_Point
             }
-            simulatedFreeFaceRow.Range = If(dynamicCompressiveStrength.isNan OrElse dynamicTensileStrength.isNan, String.Empty, String.Format(My.Resources.UI_Strings.str_MPa_MPa, dynamicTensileStrength.FormatDecimal(2, True), dynamicCompressiveStrength.FormatDecimal(2, True)))
-            simulatedFreeFaceRow.Value = If(simulatedFreeFaceRadialValue.isNan, String.Empty, String.Format(My.Resources.UI_Strings.str_MPa, simulatedFreeFaceRadialValue.FormatDecimal(2, True)))
+            simulatedFreeFaceRow.Range = If(Double.IsNaN(dynamicCompressiveStrength) OrElse Double.IsNaN(dynamicTensileStrength), String.Empty, String.Format(My.Resources.UI_Strings.str_MPa_MPa, dynamicTensileStrength.FormatDecimal(2, True), dynamicCompressiveStrength.FormatDecimal(2, True)))
+            simulatedFreeFaceRow.Value = If(Double.IsNaN(simulatedFreeFaceRadialValue), String.Empty, String.Format(My.Resources.UI_Strings.str_MPa, simulatedFreeFaceRadialValue.FormatDecimal(2, True)))
             ' This row is judged against the rock's dynamic tensile strength as the minimum and
             ' its compressive strength as the maximum.
             simulatedFreeFaceRow.Pass = Condition(simulatedFreeFaceRadialValue, dynamicTensileStrength, dynamicCompressiveStrength)
@@ -207,7 +207,7 @@ Public Class WorkflowResultsGrid
                 .Statistic = My.Resources.UI_Strings.str_Ratio_of_Radial_Break_to_Burden,
                 .Range = My.Resources.UI_Strings.str_45_75
             }
-            breakBurdenRow.Value = If(breakToBurden.isNan, String.Empty, String.Format(My.Resources.UI_Strings.str_FormatX, breakToBurden.FormatDecimal(2, True)))
+            breakBurdenRow.Value = If(Double.IsNaN(breakToBurden), String.Empty, String.Format(My.Resources.UI_Strings.str_FormatX, breakToBurden.FormatDecimal(2, True)))
             breakBurdenRow.Pass = Condition(breakToBurden, 45.0, 75.0)
             breakBurdenRow.GaugeValue = GetGuageValue(breakToBurden, 45.0, 75.0)
 
@@ -216,7 +216,7 @@ Public Class WorkflowResultsGrid
                 .Statistic = My.Resources.UI_Strings.str_Powder_Factor_Mass1,
                 .Range = My.Resources.UI_Strings.str_kg_tonne_kg_tonne
             }
-            powerFactorMassRow.Value = If(powderFactorMass.isNan, String.Empty, String.Format(My.Resources.UI_Strings.str_kg_tonne, powderFactorMass.FormatDecimal(2, True)))
+            powerFactorMassRow.Value = If(Double.IsNaN(powderFactorMass), String.Empty, String.Format(My.Resources.UI_Strings.str_kg_tonne, powderFactorMass.FormatDecimal(2, True)))
             powerFactorMassRow.Pass = Condition(powderFactorMass, 0.4, 0.8)
             powerFactorMassRow.GaugeValue = GetGuageValue(powderFactorMass, 0.4, 0.8)
 
@@ -232,7 +232,7 @@ Public Class WorkflowResultsGrid
             ' The range text is always formatted, even when the unit charge values give NaN
             ' bounds.
             energyFactorRow.Range = String.Format(My.Resources.UI_Strings.str_MJ_tonne_MJ_tonne, min.FormatDecimal(2, True), max.FormatDecimal(2, True))
-            energyFactorRow.Value = If(energyFactorMass.isNan, String.Empty, String.Format(My.Resources.UI_Strings.str_MJ_tonne, energyFactorMass.FormatDecimal(2, True)))
+            energyFactorRow.Value = If(Double.IsNaN(energyFactorMass), String.Empty, String.Format(My.Resources.UI_Strings.str_MJ_tonne, energyFactorMass.FormatDecimal(2, True)))
             energyFactorRow.Pass = Condition(energyFactorMass, min, max)
             energyFactorRow.GaugeValue = GetGuageValue(energyFactorMass, min, max)
 
@@ -271,7 +271,7 @@ Public Class WorkflowResultsGrid
             Dim maxLimit As Double = maxValue + gap
 
             If doubleValue >= minLimit AndAlso doubleValue <= maxLimit Then
-                result = PassFailWarnEnum.Warning
+                result = PassFailWarnEnum.Warn
             Else
                 result = PassFailWarnEnum.Fail
             End If

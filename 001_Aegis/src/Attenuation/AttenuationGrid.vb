@@ -113,7 +113,7 @@ Partial Public Class AttenuationGrid
             .HeaderText = String.Format(My.Resources.UI_Strings.str_Exclude_Value1)
             .AllowEdit = True
             .ReadOnly = False
-            .DataPropertyName = "Exclude"
+            .DataPropertyName = "ExcludeValue"
             .DataType = GetType(System.Boolean)
             .EnableHeaderMarkup = True
             .EnableFiltering = Style.Tbool.False
@@ -247,7 +247,7 @@ Partial Public Class AttenuationGrid
             .HeaderTextWithoutUnits = String.Format(My.Resources.UI_Strings.str_Explosive_Detonation_Velocity)
             .ReadOnly = False
             .AllowEdit = True
-            .DataPropertyName = "ExplosiveVod"
+            .DataPropertyName = "ExplosiveDetonationVelocity"
             .DataType = GetType(System.Double)
             .EnableHeaderMarkup = True
             .RoundingProvider = GetRoundingToNearestHundreth()
@@ -372,7 +372,7 @@ Partial Public Class AttenuationGrid
             .HeaderTextWithoutUnits = String.Format(My.Resources.UI_Strings.str_Scaled_Distance1)
             .AllowEdit = False
             .ReadOnly = True
-            .DataPropertyName = "ScaledDistanceCalculated"
+            .DataPropertyName = "CalculatedSD"
             .DataType = GetType(System.Double)
             .RoundingProvider = GetRoundingToNearestHundreth()
             ' The unit is length over the square root of charge weight. For example, 50 m from a
@@ -397,7 +397,7 @@ Partial Public Class AttenuationGrid
             .HeaderTextWithoutUnits = String.Format(My.Resources.UI_Strings.str_Scaled_Distance1)
             .AllowEdit = True
             .ReadOnly = False
-            .DataPropertyName = "ScaledDistanceCustom"
+            .DataPropertyName = "CustomSD"
             .DataType = GetType(System.Double)
             .RoundingProvider = GetRoundingToNearestHundreth()
             .UnitConverter = New CylindricalScaledDistanceConverter(CylindricalScaledDistance.unit.MetersPerKilogramRooted, CylindricalScaledDistance.unit.FeetPerLbRooted)

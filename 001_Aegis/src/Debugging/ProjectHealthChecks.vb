@@ -11,6 +11,28 @@ Namespace Debugging
     ''' </summary>
     Public Module ProjectHealthChecks
 
+        ' The checks' names and the lines they report (String.Format placeholders in the order
+        ' the checks pass them: positions are one-based, "n of m").
+        Private Const ConsistencyCheckName As String = "Database products check"
+        Private Const EmptyObjectsCheckName As String = "Empty objects check"
+        Private Const ProjectMustBeLoadedMessage As String = "A project must be loaded."
+        Private Const ScenariosMustBeLoadedMessage As String = "The project's scenarios must be loaded."
+        Private Const NullExplosivesMessage As String = "Charge {0} of {1} in hole {2}, ring {3}, ring set {4}, scenario {5} has no explosive."
+        Private Const NullDetonatorMessage As String = "Priming point {0} of {1} of charge {2} of {3} in hole {4}, ring {5}, ring set {6}, scenario {7} has no detonator."
+        Private Const NullPrimerMessage As String = "Priming point {0} of {1} of charge {2} of {3} in hole {4}, ring {5}, ring set {6}, scenario {7} has no primer."
+        Private Const EmptyScenarioMessage As String = "Scenario {0} of {1} is empty."
+        Private Const EmptyRingSetCollectionMessage As String = "Scenario {0} has no ring set list."
+        Private Const EmptyRingSetMessage As String = "Scenario {0} holds an empty ring set."
+        Private Const EmptyRingEntityCollectionMessage As String = "Ring set {0}, scenario {1} has no ring list."
+        Private Const EmptyRingEntityMessage As String = "Ring set {0}, scenario {1} holds an empty ring."
+        Private Const EmptyRingMessage As String = "Ring set {0}, scenario {1} holds a ring without its ring data."
+        Private Const EmptyHoleCollectionMessage As String = "Ring {0}, ring set {1}, scenario {2} has no hole list."
+        Private Const EmptyHoleMessage As String = "Ring {0}, ring set {1}, scenario {2} holds an empty hole."
+        Private Const EmptyChargeCollectionMessage As String = "Hole {0}, ring {1}, ring set {2}, scenario {3} has no charge list."
+        Private Const EmptyChargeMessage As String = "Hole {0}, ring {1}, ring set {2}, scenario {3} holds an empty charge."
+        Private Const EmptyPrimingPointCollectionMessage As String = "Charge {0} of {1} in hole {2}, ring {3}, ring set {4}, scenario {5} has no priming point list."
+        Private Const EmptyPrimingPointMessage As String = "Charge {0} of {1} in hole {2}, ring {3}, ring set {4}, scenario {5} holds an empty priming point."
+
         ''' <summary>
         ''' Returns a list of errors if any null database products are present in the input
         ''' </summary>

@@ -43,6 +43,60 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        ' The user settings the program reads through My.Settings.
+
+        ''' <summary>Draws the backsight overlay's debug lines (debug builds only).</summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("False")>
+        Public Property enable_backsight_debug() As Boolean
+            Get
+                Return CType(Me("enable_backsight_debug"), Boolean)
+            End Get
+            Set
+                Me("enable_backsight_debug") = value
+            End Set
+        End Property
+
+        ''' <summary>The line colour of the planned-hole overlay of the surveyed-holes import.</summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("Blue")>
+        Public Property PlannedHoleOverlayLineColor() As Global.System.Drawing.Color
+            Get
+                Return CType(Me("PlannedHoleOverlayLineColor"), Global.System.Drawing.Color)
+            End Get
+            Set
+                Me("PlannedHoleOverlayLineColor") = value
+            End Set
+        End Property
+
+        ''' <summary>Makes the stope layout grid read-only (its rows' values are then refreshed from the rings).</summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("False")>
+        Public Property Disable_Grid_Editing() As Boolean
+            Get
+                Return CType(Me("Disable_Grid_Editing"), Boolean)
+            End Get
+            Set
+                Me("Disable_Grid_Editing") = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Licence levels that let the reports of a ring set (22) or of a blast (66) be exported with them. The
+        ''' licence grants them, not a setting: nothing here grants them.
+        ''' </summary>
+        Public ReadOnly Property LicLevel22() As Boolean
+            Get
+                Return False
+            End Get
+        End Property
+
+        Public ReadOnly Property LicLevel66() As Boolean
+            Get
+                Return False
+            End Get
+        End Property
     End Class
 End Namespace
 

@@ -96,8 +96,8 @@ Public Class AttenuationCalculatorDP
 
         Dim ddp As AttenuationCalculatorDP
         Dim datapoints As List(Of Attenuation.AttenuationDataPoint)
-        Dim rock As Common.Core.Rock
-        Dim explosive As Common.Core.Explosive
+        Dim rock As UUBase.Common.Core.Rock
+        Dim explosive As UUBase.Common.Core.Explosive
 
         If dp Is Nothing Then
             result = Nothing

@@ -31,7 +31,7 @@ Namespace Serialization
         ''' Names of the types this package can be loaded into.
         ''' </summary>
         Public Shared Function GetAcceptableTypeNames() As String()
-            Return {agb.awqd(25324)}
+            Return {k.agb.awqd(25324)}
         End Function
     End Class
 End Namespace

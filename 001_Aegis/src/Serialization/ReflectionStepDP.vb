@@ -27,11 +27,11 @@ Public Class ReflectionStepDP
         markers = New List(Of PointMarkerDP)
         ' Each list keeps its source order, and the current markers and the original list are
         ' packaged independently of each other.
-        For Each marker As Common.Core.PointMarker In item.PointMarkers
+        For Each marker As UUBase.Common.Core.PointMarker In item.PointMarkers
             markers.Add(PointMarkerDP.GetDataPackage(marker))
         Next
         originalMarkerList = New List(Of PointMarkerDP)
-        For Each marker As Common.Core.PointMarker In item.OriginalReflectionPointList
+        For Each marker As UUBase.Common.Core.PointMarker In item.OriginalReflectionPointList
             originalMarkerList.Add(PointMarkerDP.GetDataPackage(marker))
         Next
         dp.isWeightScaled = item.IsWeightScaled
@@ -49,19 +49,19 @@ Public Class ReflectionStepDP
     Public Shared Function LoadFromDataPackage(dp As ReflectionStepDP) As ReflectionViewController
         Dim result As ReflectionViewController
 
-        Dim markers As List(Of Common.Core.PointMarker)
-        Dim originalMarkerList As List(Of Common.Core.PointMarker)
+        Dim markers As List(Of UUBase.Common.Core.PointMarker)
+        Dim originalMarkerList As List(Of UUBase.Common.Core.PointMarker)
 
         If dp Is Nothing Then
             result = Nothing
             Return result
         End If
 
-        markers = New List(Of Common.Core.PointMarker)
+        markers = New List(Of UUBase.Common.Core.PointMarker)
         For Each marker As PointMarkerDP In dp.Markers
             markers.Add(PointMarkerDP.LoadFromDataPackage(marker))
         Next
-        originalMarkerList = New List(Of Common.Core.PointMarker)
+        originalMarkerList = New List(Of UUBase.Common.Core.PointMarker)
         For Each marker As PointMarkerDP In dp.OriginalReflectionPointList
             originalMarkerList.Add(PointMarkerDP.LoadFromDataPackage(marker))
         Next

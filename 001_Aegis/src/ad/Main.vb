@@ -76,7 +76,7 @@ Friend NotInheritable Class Main
         ' another process already holds the name, so only the first copy gets past this check.
         mtx = New Mutex(True, "Aegis.SingleInstance", createdNew)
         If Not createdNew Then
-            MessageBox.Show(My.Resources.UI_Strings.str_Another_instance_of_Aegis_is_already, My.Resources.UI_Strings.str_Aegis_Second_Instance_Warning)
+            MessageBox.Show(Global.Aegis.My.Resources.UI_Strings.str_Another_instance_of_Aegis_is_already, Global.Aegis.My.Resources.UI_Strings.str_Aegis_Second_Instance_Warning)
 
             ' Posts the program's registered message to every top-level window before this copy
             ' quits. Nothing after this block runs for a second instance.
@@ -108,8 +108,8 @@ Friend NotInheritable Class Main
                             Paths.CopyDirectory(sourcePath, newPath, False)
                         Catch ex As Exception
                             MessageBox.Show(Nothing,
-                                My.Resources.UI_Strings.str_Access_to_the_selected_folder,
-                                My.Resources.UI_Strings.str_Invalid_Folder,
+                                Global.Aegis.My.Resources.UI_Strings.str_Access_to_the_selected_folder,
+                                Global.Aegis.My.Resources.UI_Strings.str_Invalid_Folder,
                                 MessageBoxButtons.OK, MessageBoxIcon.Error)
                             Return New CustomActionResult(False, ButtonPressed.Cancel)
                         End Try
@@ -145,23 +145,23 @@ Friend NotInheritable Class Main
         Dim globalSettings As New Aegis.GlobalSettings()
 
         _log.Debug("Show Splash Screen and Pass Through GlobalSettings During Form Load")
-        _log.Debug($"Set Explicit Culture on Form Instantiation: {My.Resources.UI_Strings.Culture.DisplayName}")
+        _log.Debug($"Set Explicit Culture on Form Instantiation: {Global.Aegis.My.Resources.UI_Strings.Culture.DisplayName}")
         _log.Debug($"Thread Culture When Form Instantiated: {Thread.CurrentThread.CurrentUICulture.DisplayName}")
         Main5 = New Aegis.SplashScreenForm5
         Main5.StartPosition = FormStartPosition.CenterScreen
         Main5.TopMost = True
         ' Main5 is public and shared, so each use re-checks it for Nothing.
-        If Not Main5 Is Nothing Then Main5.StatusMessage = My.Resources.UI_Strings.str_Loading_Aegis
+        If Not Main5 Is Nothing Then Main5.StatusMessage = Global.Aegis.My.Resources.UI_Strings.str_Loading_Aegis
 
         _mainForm = New Aegis.Main(globalSettings)
-        _log.Debug($"Set Explicit Culture on Form Instantiation: {My.Resources.UI_Strings.Culture.DisplayName}")
+        _log.Debug($"Set Explicit Culture on Form Instantiation: {Global.Aegis.My.Resources.UI_Strings.Culture.DisplayName}")
         _log.Debug($"Thread Culture When Form Instantiated: {Thread.CurrentThread.CurrentUICulture.DisplayName}")
         _log.Debug("Show Splash Form")
         ' The splash is owned by the main form. DoEvents paints it before the blocking database
         ' load.
         Main5.Show(_mainForm)
         Application.DoEvents()
-        If Not Main5 Is Nothing Then Main5.StatusMessage = My.Resources.UI_Strings.str_Loading_Database
+        If Not Main5 Is Nothing Then Main5.StatusMessage = Global.Aegis.My.Resources.UI_Strings.str_Loading_Database
 
         _log.Debug("Load Sqlite DB")
         ' Falls back to the default database when the saved repository file does not exist.
@@ -205,8 +205,8 @@ Friend NotInheritable Class Main
                             newRepository.Load()
                         Catch loadEx As Exception
                             MessageBox.Show(_mainForm,
-                                My.Resources.UI_Strings.str_Access_to_the_selected_folder,
-                                My.Resources.UI_Strings.str_Invalid_Folder,
+                                Global.Aegis.My.Resources.UI_Strings.str_Access_to_the_selected_folder,
+                                Global.Aegis.My.Resources.UI_Strings.str_Invalid_Folder,
                                 MessageBoxButtons.OK, MessageBoxIcon.Error)
                             Return New CustomActionResult(False, ButtonPressed.Cancel)
                         End Try
@@ -251,16 +251,16 @@ Friend NotInheritable Class Main
 
         _mainForm.ApplicationReadyToContinue = True
 
-        If Not Main5 Is Nothing Then Main5.StatusMessage = My.Resources.UI_Strings.str_Determining_License_Status
+        If Not Main5 Is Nothing Then Main5.StatusMessage = Global.Aegis.My.Resources.UI_Strings.str_Determining_License_Status
         _log.Debug("Show the MainForm")
 
-        _log.Debug($"Set Explicit Culture on Form Instantiation: {My.Resources.UI_Strings.Culture.DisplayName}")
+        _log.Debug($"Set Explicit Culture on Form Instantiation: {Global.Aegis.My.Resources.UI_Strings.Culture.DisplayName}")
         _log.Debug($"Thread Culture When Form Instantiated: {Thread.CurrentThread.CurrentUICulture.DisplayName}")
 
         ' Blocks until the main form closes. The lines after it are the shutdown path.
         Application.Run(_mainForm)
 
-        _log.Debug($"Aegis Shutdown {My.Resources.UI_Strings.Culture.DisplayName}")
+        _log.Debug($"Aegis Shutdown {Global.Aegis.My.Resources.UI_Strings.Culture.DisplayName}")
         _log.Debug($"Thread Culture At Shutdown: {Thread.CurrentThread.CurrentUICulture.DisplayName}")
         _log.Debug("Release Single Instance Mutex")
 
@@ -417,9 +417,9 @@ Friend NotInheritable Class Main
 
         Return CustomMessageBox.
             ShowCustomButtonAndCancel(_mainForm,
-                            My.Resources.UI_Strings.str_Unauthorized_Access_Default_Root,
-                            text & vbCrLf & My.Resources.UI_Strings.str_Select_a_new_Root_folder,
-                            My.Resources.UI_Strings.str_Browse1,
+                            Global.Aegis.My.Resources.UI_Strings.str_Unauthorized_Access_Default_Root,
+                            text & vbCrLf & Global.Aegis.My.Resources.UI_Strings.str_Select_a_new_Root_folder,
+                            Global.Aegis.My.Resources.UI_Strings.str_Browse1,
                             Function() As CustomActionResult
 
                                 'Return a cancel if no path
@@ -433,7 +433,7 @@ Friend NotInheritable Class Main
                                         .SelectedPath = root
                                         .ShowNewFolderButton = False
 
-                                        .Description = My.Resources.UI_Strings.str_Select_a_new_Aegis_Root
+                                        .Description = Global.Aegis.My.Resources.UI_Strings.str_Select_a_new_Aegis_Root
 
                                         If .ShowDialog() = DialogResult.OK Then
                                             result = .SelectedPath

@@ -5,7 +5,7 @@ Imports System.Management
 Imports System.Text
 Imports System.IO
 Imports System.Security.Cryptography
-Imports k
+Imports Aegis.k
 
 Namespace Global.j
     ''' <summary>

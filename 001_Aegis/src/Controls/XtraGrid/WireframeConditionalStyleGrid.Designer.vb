@@ -66,10 +66,10 @@ Partial Class WireframeConditionalStyleGrid
         GridControl1.EmbeddedNavigator.AccessibleName = resources.GetString("resource.AccessibleName")
         GridControl1.EmbeddedNavigator.AllowHtmlTextInToolTip = CType(resources.GetObject("resource.AllowHtmlTextInToolTip"), DefaultBoolean)
         GridControl1.EmbeddedNavigator.Anchor = CType(resources.GetObject("resource.Anchor"), AnchorStyles)
-        GridControl1.EmbeddedNavigator.BackgroundImage = CType(resources.GetObject("resource.BackgroundImage"), Drawing.Image)
+        GridControl1.EmbeddedNavigator.BackgroundImage = CType(resources.GetObject("resource.BackgroundImage"), System.Drawing.Image)
         GridControl1.EmbeddedNavigator.BackgroundImageLayout = CType(resources.GetObject("resource.BackgroundImageLayout"), ImageLayout)
         GridControl1.EmbeddedNavigator.ImeMode = CType(resources.GetObject("resource.ImeMode"), ImeMode)
-        GridControl1.EmbeddedNavigator.MaximumSize = CType(resources.GetObject("resource.MaximumSize"), Drawing.Size)
+        GridControl1.EmbeddedNavigator.MaximumSize = CType(resources.GetObject("resource.MaximumSize"), System.Drawing.Size)
         GridControl1.EmbeddedNavigator.TextLocation = CType(resources.GetObject("resource.TextLocation"), NavigatorButtonsTextLocation)
         GridControl1.EmbeddedNavigator.ToolTip = resources.GetString("resource.ToolTip")
         GridControl1.EmbeddedNavigator.ToolTipIconType = CType(resources.GetObject("resource.ToolTipIconType"), ToolTipIconType)
@@ -209,7 +209,7 @@ Partial Class WireframeConditionalStyleGrid
         ' 
         BarAndDockingController1.AppearancesBar.Dock.BackColor = SystemColors.Control
         BarAndDockingController1.AppearancesBar.Dock.Options.UseBackColor = True
-        BarAndDockingController1.AppearancesDocking.Panel.BackColor = Drawing.Color.FromArgb(CByte(0), CByte(0), CByte(192))
+        BarAndDockingController1.AppearancesDocking.Panel.BackColor = System.Drawing.Color.FromArgb(CByte(0), CByte(0), CByte(192))
         BarAndDockingController1.AppearancesDocking.Panel.Options.UseBackColor = True
         BarAndDockingController1.PropertiesBar.AllowLinkLighting = False
         ' 
@@ -265,7 +265,7 @@ Partial Class WireframeConditionalStyleGrid
     End Sub
 
     Friend WithEvents GridControl1 As DevExpress.XtraGrid.GridControl
-    Friend WithEvents GridView1 As Views.Grid.GridView
+    Friend WithEvents GridView1 As DevExpress.XtraGrid.Views.Grid.GridView
     Friend WithEvents ColumnRank As Columns.GridColumn
     Friend WithEvents ColumnCriteria As Columns.GridColumn
     Friend WithEvents BarManager1 As BarManager

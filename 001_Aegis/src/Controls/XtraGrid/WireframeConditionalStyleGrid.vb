@@ -143,9 +143,9 @@ Partial Public Class WireframeConditionalStyleGrid
             If dataProvider.CanEditPolygonStyle(e.RowHandle) Then
                 ' Transparent keeps the normal row look where the style can be edited. Light grey
                 ' marks rows where it cannot.
-                e.Appearance.BackColor = Drawing.Color.Transparent
+                e.Appearance.BackColor = System.Drawing.Color.Transparent
             Else
-                e.Appearance.BackColor = Drawing.Color.LightGray
+                e.Appearance.BackColor = System.Drawing.Color.LightGray
             End If
         End If
     End Sub
@@ -321,9 +321,9 @@ Partial Public Class WireframeConditionalStyleGrid
 
         End Sub
 
-        Public Function CalcSize(graphics1 As Graphics) As Drawing.Size Implements DevExpress.XtraEditors.CustomEditor.IAnyControlEdit.CalcSize
+        Public Function CalcSize(graphics1 As Graphics) As System.Drawing.Size Implements DevExpress.XtraEditors.CustomEditor.IAnyControlEdit.CalcSize
             ' Requests a fixed 700 by 20 size regardless of the graphics passed in.
-            Return New Drawing.Size(700, 20)
+            Return New System.Drawing.Size(700, 20)
         End Function
 
         Public Function GetDisplayText(editValue As Object) As String Implements DevExpress.XtraEditors.CustomEditor.IAnyControlEdit.GetDisplayText

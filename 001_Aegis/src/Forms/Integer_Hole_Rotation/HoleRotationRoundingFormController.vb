@@ -73,7 +73,7 @@ Public Class HoleRotationRoundingFormController
             ' raises neither notification.
             If _selectedRings IsNot value Then
                 _selectedRings = value
-                OnPropertyChanged(UI_Strings.str_ApplyTo)
+                OnPropertyChanged(PI_SELECTEDRINGS)
                 RaiseEvent RingsSelected(Me, New EventArgs())
             End If
         End Set
@@ -96,7 +96,7 @@ Public Class HoleRotationRoundingFormController
         Set(value As RingEntityRoundedRotationAngles.StartingHole)
             If _startingHole <> value Then
                 _startingHole = value
-                OnPropertyChanged(UI_Strings.str_StartingHole)
+                OnPropertyChanged(PI_STARTING_HOLE)
             End If
         End Set
     End Property
@@ -112,7 +112,7 @@ Public Class HoleRotationRoundingFormController
             ' view raises no change notification.
             If Not _startingAngle.EffectivelyEquals(value, 0.00001) Then
                 _startingAngle = value
-                OnPropertyChanged(UI_Strings.str_StartingAngle)
+                OnPropertyChanged(PI_STARTING_ANGLE)
             End If
         End Set
     End Property
@@ -126,7 +126,7 @@ Public Class HoleRotationRoundingFormController
         Set(value As Double)
             If Not _roundTo.EffectivelyEquals(value, 0.00001) Then
                 _roundTo = value
-                OnPropertyChanged(UI_Strings.str_RoundTo)
+                OnPropertyChanged(PI_ROUND_TO)
             End If
         End Set
     End Property
@@ -140,7 +140,7 @@ Public Class HoleRotationRoundingFormController
         Set(value As HoleRotationRoundingForm.IntegerHoleRotationStartingPoint)
             If _startRoundingFromSlot <> value Then
                 _startRoundingFromSlot = value
-                OnPropertyChanged(UI_Strings.str_StartRoundingFromSlot)
+                OnPropertyChanged(PI_START_ROUNDING_FROM_SLOT)
             End If
         End Set
     End Property
@@ -163,7 +163,7 @@ Public Class HoleRotationRoundingFormController
             ' a notification.
             If value <> _toeSpacing Then
                 _toeSpacing = value
-                OnPropertyChanged(UI_Strings.str_ToeSpacing)
+                OnPropertyChanged(PI_TOE_SPACING)
             End If
         End Set
     End Property

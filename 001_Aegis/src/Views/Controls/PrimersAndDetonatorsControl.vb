@@ -117,7 +117,7 @@ Public Class PrimersAndDetonatorsControl
                     primerCombobox.SelectedIndex = 0
                 ElseIf primerProviderField Is Nothing Then
                     'We have to display a repository, but it does not anymore
-                    Dim fakePrimers As New List(Of UUBase.Common.Core.Primer) From {New UUBase.Common.Core.Primer With {.Name = primerField.ID.Replace(AegisTranslationStrings.space, UUTranslateString("separator_between_name_in_dropdown"))}}
+                    Dim fakePrimers As New List(Of UUBase.Common.Core.Primer) From {New UUBase.Common.Core.Primer With {.Name = primerField.ID.Replace(My.Resources.UI_Strings.space, My.Resources.UI_Strings.separator_between_name_in_dropdown)}}
                     primerCombobox.Initialize(fakePrimers, DisplayBaseUnits)
                     primerCombobox.SelectedItem = fakePrimers.First
                 Else
@@ -144,7 +144,7 @@ Public Class PrimersAndDetonatorsControl
                     detonatorsCombobox.SelectedIndex = 0
                 ElseIf detonatorProviderField Is Nothing Then
                     'We have to display a repository, but it does not anymore
-                    Dim fakeDetonators As New List(Of UUBase.Common.Core.Detonator) From {New UUBase.Common.Core.Detonator With {.Name = detonatorField.ID.Replace(AegisTranslationStrings.space, UUTranslateString("separator_between_name_in_dropdown"))}}
+                    Dim fakeDetonators As New List(Of UUBase.Common.Core.Detonator) From {New UUBase.Common.Core.Detonator With {.Name = detonatorField.ID.Replace(My.Resources.UI_Strings.space, My.Resources.UI_Strings.separator_between_name_in_dropdown)}}
                     detonatorsCombobox.Initialize(fakeDetonators, DisplayBaseUnits)
                     detonatorsCombobox.SelectedItem = fakeDetonators.First
                 Else
