@@ -449,6 +449,12 @@ Namespace Common.Core
         End Function
 
         ''' <summary>The toe's distance from the ring plane, positive along the normal. NaN without a ring.</summary>
+        ''' <summary>The collar's signed distance from the ring's plane (NaN without ring plane or collar).</summary>
+        Public Function CalculateCollarOffsetFromRingPlane() As Double
+            If RingPlane Is Nothing OrElse Collar Is Nothing Then Return Double.NaN
+            Return RingPlane.signedDistanceTo(Collar)
+        End Function
+
         Public Function CalculateToeOffsetFromRingPlane() As Double
             If RingPlane Is Nothing OrElse Toe Is Nothing Then Return Double.NaN
             Return RingPlane.signedDistanceTo(Toe)

@@ -41,7 +41,8 @@ Namespace Common.Core.Interfaces
 
     ''' <summary>Saved parameters that the user may restore by name.</summary>
     Public Interface IRestorableDataTransferObject
-        ReadOnly Property Name As String
+        ''' <summary>The name it is listed and restored by; renaming the saved parameters sets it.</summary>
+        Property Name As String
     End Interface
 
 End Namespace
