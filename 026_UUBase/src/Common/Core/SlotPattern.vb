@@ -36,6 +36,12 @@ Namespace Common.Core
             _sequence = sequence
         End Sub
 
+        ''' <summary>A hole not numbered yet (no ID, sequence 0) with the radii of its passes: the slot editor's preview of the hole it adds.</summary>
+        Public Sub New(x As Double, y As Double, radii As Double(), loaded As Boolean)
+            Me.New(String.Empty, x, y, 0, loaded, 0)
+            Me.Radii = If(radii Is Nothing, Nothing, CType(radii.Clone(), Double()))
+        End Sub
+
         Private Sub Changed(name As String)
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(name))
         End Sub
