@@ -13,6 +13,14 @@ Imports System.ComponentModel
     End Sub
 
     ''' <summary>
+    ''' A row of a delimited export is DATA_EXPORT_FORMAT_STR, the delimiter, then
+    ''' DATA_EXPORT_FORMAT_UNITS, formatted with the label and the value (which FormatDecimalWithUnits
+    ''' gives with its unit after the same delimiter).
+    ''' </summary>
+    Public Const DATA_EXPORT_FORMAT_STR As String = "{0}"
+    Public Const DATA_EXPORT_FORMAT_UNITS As String = "{1}"
+
+    ''' <summary>
     ''' FormatDecimal for a ui view item
     ''' </summary>
     <Extension()> Public Function FormatDecimal(ByVal value As Double, ByVal unit_view_item As IDisplayDecimalsWithUnits) As String

@@ -64,6 +64,8 @@ namespace DevComponents.AdvTree
         public bool AllowExternalDrop { get; set; } = true;
         public bool KeyboardSearchEnabled { get; set; } = true;
         public int DropAsChildOffset { get; set; }
+        /// <summary>Whether the tree scrolls sideways when its nodes are wider than it.</summary>
+        public bool HScrollBarVisible { get; set; } = true;
         public bool HotTracking { get; set; }
         public bool CellEdit { get; set; }
         public bool ExpandButtonVisible { get; set; } = true;
@@ -473,7 +475,7 @@ namespace DevComponents.AdvTree
                 width = Math.Max(width, nodeRight);
                 y += h;
             }
-            var min = new Size(width, y);
+            var min = new Size(HScrollBarVisible ? width : 0, y);
             if (AutoScrollMinSize != min) AutoScrollMinSize = min;
             PlaceHostedControls();
         }

@@ -76,7 +76,9 @@ namespace DevComponents.DotNetBar
         internal void OnSubItemsChanged(CollectionChangeEventArgs e) { SubItemsChanged?.Invoke(this, e); }
 
         public void RaiseClick() { OnClick(EventArgs.Empty); }
-        protected virtual void OnClick(EventArgs e) { Click?.Invoke(this, e); }
+        protected virtual void OnClick(EventArgs e) { OnClick(); Click?.Invoke(this, e); }
+        /// <summary>Called when the item is clicked, before its Click event.</summary>
+        protected virtual void OnClick() { }
 
         /// <summary>Shows the item's current values again.</summary>
         public virtual void Refresh()
@@ -345,7 +347,7 @@ namespace DevComponents.DotNetBar
         public eHorizontalItemsAlignment HorizontalItemAlignment { get; set; }
         public eVerticalItemsAlignment VerticalItemAlignment { get; set; }
         public int ItemSpacing { get; set; }
-        public int MinimumSize { get; set; }
+        public Size MinimumSize { get; set; }
         public bool ResizeItemsToFit { get; set; } = true;
         public ElementStyle BackgroundStyle { get; } = new ElementStyle();
         public ElementStyle TitleStyle { get; } = new ElementStyle();

@@ -335,7 +335,8 @@ Partial Public Class RecursiveDataBindingController
         End Property
 
         Private Sub recursiveControlPropertyChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs)
-            If e.PropertyName = _controlProperty Then
+            ' As on the text path, a read-only data property is only shown.
+            If e.PropertyName = _controlProperty AndAlso _dataPropertyInfo.CanWrite Then
                 Dim newVal As Object = _controlPropertyInfo.GetValue(_control, Nothing)
                 _dataPropertyInfo.SetValue(_boundObject, newVal, Nothing)
             End If

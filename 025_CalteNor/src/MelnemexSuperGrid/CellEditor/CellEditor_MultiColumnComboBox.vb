@@ -30,6 +30,34 @@ Namespace StromaSuperGrid.CellEditor
         Private _MinHeight As Integer
 #End Region
 
+        ''' <summary>
+        ''' The editor a ColumnComboBox makes from its argument: the list, the drop-down's columns and
+        ''' headers, the value and display properties, filtering, disabling, rounding, units and lock
+        ''' field. The drop-down is one item high at least and as high as its items up to
+        ''' MaxDropDownItems.
+        ''' </summary>
+        Public Sub New(args As MultiColumnComboBoxInputArgument)
+            _Data = args.Data
+            _FilterProperty = args.FilterProperty
+            _DisplayProperty = args.DisplayProperty
+            _RoundingProvider = args.RoundingProvider
+            _DisablingProperty = args.DisablingProperty
+            _DisplayBaseUnits = args.DisplayBaseUnits
+            _DisplayUnitsInHeader = args.DisplayUnitsInHeader
+            _UnitConverter = args.UnitConverter
+            _LockComboBoxField = args.LockComboBoxField
+            _RowHeight = ItemHeight
+            _MinHeight = ItemHeight
+            _MaxHeight = ItemHeight * MaxDropDownItems
+
+            AddHandler DataColumnCreated, AddressOf ComboBox_DataColumnCreated
+            If args.ColumnFields IsNot Nothing Then DropDownColumns = String.Join(",", args.ColumnFields)
+            If args.ColumnHeaders IsNot Nothing Then DropDownColumnsHeaders = String.Join(vbCrLf, args.ColumnHeaders)
+            ValueMember = args.ValueProperty
+            DisplayMember = args.DisplayProperty
+            If _Data IsNot Nothing Then AddHandler _Data.ListChanged, AddressOf UpdateDropDownHeight
+        End Sub
+
 #Region "Events"
         ''' <summary>
         ''' Hooks each drop-down column's tree so that every item node can be disabled and every

@@ -263,14 +263,21 @@ Namespace UU_IO.Datamine.Readers
         End Function
 
         Public Sub New()
+            Me.New(Nothing, Nothing)
+        End Sub
 
+        ''' <summary>
+        ''' A reader of the file; with a converter, the file's lengths are in its target unit and are
+        ''' read in its base unit (Nothing: coordinates are kept as read).
+        ''' </summary>
+        Public Sub New(ByVal filePath As String, ByVal converter As UUBase.Common.Math.Units.UnitConverter)
+            FileName = filePath
             _errors = New List(Of Tuple(Of Integer, String))
             _equalityComparer = New CultureVariantIgnoreCase
 
             _expectedFormats = New List(Of IDatamineRingFormat)
-            ' Only the Aegis format is registered. Its converter is Nothing, so coordinates are
-            ' kept as read.
-            _expectedFormats.Add(New CSVRingReaderAegis(_equalityComparer, Nothing))
+            ' Only the Aegis format is registered.
+            _expectedFormats.Add(New CSVRingReaderAegis(_equalityComparer, converter))
         End Sub
     End Class
 End Namespace

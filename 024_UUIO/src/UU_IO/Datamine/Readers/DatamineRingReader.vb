@@ -7,6 +7,15 @@ Namespace UU_IO.Datamine.Readers
         Inherits DatamineFileReader
 
         Private _unitConverter As UnitConverter
+
+        ''' <summary>
+        ''' A reader of the file; with a converter, the file's lengths are in its target unit and are
+        ''' read in its base unit (Nothing: coordinates stay in the file's own units).
+        ''' </summary>
+        Public Sub New(ByVal filePath As String, ByVal converter As UnitConverter)
+            MyBase.New(filePath)
+            _unitConverter = converter
+        End Sub
         ''' <summary>
         ''' Every one of these columns must be present, or OnFieldColumnsProcessed rejects the file.
         ''' </summary>
