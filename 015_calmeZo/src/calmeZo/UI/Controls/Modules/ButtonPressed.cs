@@ -16,6 +16,8 @@ namespace calmeZo.UI.Controls.Modules
         Close = 7,
         Retry = 8,
         Yes = 9,
-        No = 10
+        No = 10,
+        /// <summary>A dialog's own third button (its action's result), e.g. an Email button.</summary>
+        Button3 = 11
     }
 }
