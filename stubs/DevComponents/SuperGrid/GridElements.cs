@@ -526,8 +526,9 @@ namespace DevComponents.DotNetBar.SuperGrid
             sorted.Sort((p, q) => { int c = Compare(p.r, q.r); return c != 0 ? c : p.i.CompareTo(q.i); });
             RowList.Clear();
             foreach (var p in sorted) RowList.Add(p.r);
-            if (GroupColumns.Count > 0) ApplyGrouping();
+            if (GroupColumns.Count > 0) { ApplyGrouping(); return; }
             InvalidateLayout();
+            grid?.DoLayoutOrderUpdated(this);
         }
 
         private static int CompareValues(object a, object b)
@@ -551,6 +552,7 @@ namespace DevComponents.DotNetBar.SuperGrid
             else BuildGroups(RowList, data, 0);
             InvalidateLayout();
             SuperGrid?.DoGroupChanged(this);
+            SuperGrid?.DoLayoutOrderUpdated(this);
         }
 
         private void BuildGroups(GridItemsCollection into, List<GridRow> rows, int level)

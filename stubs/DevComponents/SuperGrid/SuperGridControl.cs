@@ -133,6 +133,10 @@ namespace DevComponents.DotNetBar.SuperGrid
         internal void DoDataFilteringComplete(GridPanel panel) => DataFilteringComplete?.Invoke(this, new GridEventArgs(panel));
         internal void DoGroupChanged(GridPanel panel) => GroupChanged?.Invoke(this, new GridGroupChangedEventArgs(panel));
 
+        /// <summary>Raised after a panel's rows were put in another order (sorted or grouped).</summary>
+        public event EventHandler<GridEventArgs> LayoutOrderUpdated;
+        internal void DoLayoutOrderUpdated(GridPanel panel) => LayoutOrderUpdated?.Invoke(this, new GridEventArgs(panel));
+
         internal object DoGetGroupId(GridPanel panel, GridRow row, GridColumn column)
         {
             var e = new GridGetGroupIdEventArgs(panel, row, column, row.GetCell(column.ColumnIndex)?.Value);
