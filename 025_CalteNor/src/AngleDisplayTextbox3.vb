@@ -55,8 +55,15 @@ Public Class AngleDisplayTextbox3
             mwhValue = Val
             showValue()
             OnPropertyChanged(PI_VALUE)
+            RaiseEvent ValueChanged(Me, EventArgs.Empty)
         End Set
     End Property
+
+    ''' <summary>
+    ''' Raised with PropertyChanged: a binding that listens for a property's own change event
+    ''' (Mono's) writes the value back through it.
+    ''' </summary>
+    Public Event ValueChanged As EventHandler
 
     Private mConv As IAngleConverter
     Public Property AngularConvention() As IAngleConverter
