@@ -47,7 +47,14 @@ Public Class DelimitedDoubleUnitInput
     Public Event PropertyChanged(sender As Object, e As ComponentModel.PropertyChangedEventArgs) Implements ComponentModel.INotifyPropertyChanged.PropertyChanged
     Public Sub OnPropertyChanged(ByVal str As String)
         RaiseEvent PropertyChanged(Me, New ComponentModel.PropertyChangedEventArgs(str))
+        If str = PI_BASE_VALUES Then RaiseEvent BaseValuesChanged(Me, EventArgs.Empty)
     End Sub
+
+    ''' <summary>
+    ''' Raised with PropertyChanged for BaseValues: a binding that listens for a property's own
+    ''' change event (Mono's) writes the values back through it.
+    ''' </summary>
+    Public Event BaseValuesChanged As EventHandler
 
     Private value_previously_input As String
 
