@@ -434,6 +434,12 @@ Namespace ProjectTree
                 _rootProject = Me
             End Sub
 
+            ''' <summary>A root showing the text given (the project's name).</summary>
+            Public Sub New(ByVal text As String)
+                Me.New()
+                _text = text
+            End Sub
+
             ''' <summary>
             ''' Friend, so only code in this assembly can raise the event. The sender passed is the
             ''' node whose contents changed, not the root itself.
