@@ -151,6 +151,8 @@ namespace DevComponents.DotNetBar
             get { foreach (BaseItem i in List) if (i.Name == name) return i; return null; }
         }
         public int Add(BaseItem item) => List.Add(item);
+        /// <summary>Adds the item at the position given.</summary>
+        public int Add(BaseItem item, int index) { List.Insert(index, item); return index; }
         public void AddRange(BaseItem[] items) { foreach (var i in items) List.Add(i); }
         public void Insert(int index, BaseItem item) => List.Insert(index, item);
         public void Remove(BaseItem item) => List.Remove(item);

@@ -379,6 +379,16 @@ Namespace UU_IO.Surpac
             Public Property point As Point3
             Public Property stope As String
             Public Property ring As String
+
+            Public Sub New()
+            End Sub
+
+            ''' <summary>A point of a custom line with the stope and ring it marks.</summary>
+            Public Sub New(point As Point3, stope As String, ring As String)
+                Me.point = point
+                Me.stope = stope
+                Me.ring = ring
+            End Sub
         End Class
     End Class
 
