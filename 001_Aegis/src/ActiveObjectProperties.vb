@@ -1,6 +1,16 @@
 Partial Public Class ActiveObjectProperties
     Inherits ChildFormSuperClass
     Private mActiveProject As ProjectInteractionObject
+
+    ''' <summary>A property grid of the active hole, ring, ring set, scenario or loading parameters, chosen in the combo.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        mActiveProject = globalSettings.InteractionObject
+        EnumerationComboBox1.Initialize(GetType(ObjectLevel), ObjectLevel.Hole)
+        AddHandler EnumerationComboBox1.SelectedIndexChanged, AddressOf SourceObjectChangedHandler
+        SourceObjectChangedHandler(Me, EventArgs.Empty)
+    End Sub
     ''' <summary>
     ''' Members are compared against the combo box SelectedIndex, so their order must match the
     ''' order of the items in the list. Reordering or inserting a member changes which object each

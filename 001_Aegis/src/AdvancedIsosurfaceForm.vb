@@ -316,7 +316,7 @@ Public Class AdvancedIsosurfaceForm
                                                                ' THEN FIND THE OVERALL MAXIMUM
                                                                Dim p0 As New Point3(vrd.X0 + x * vrd.Delta, vrd.Y0 + y * vrd.Delta, vrd.Z0 + z * vrd.Delta)
                                                                For Each charge In m_blast.Charges
-                                                                   Dim chargeLine = New LineSegment(charge.collar, charge.toe).transfrom(m_blast.Transform)
+                                                                   Dim chargeLine = New LineSegment(charge.collar, charge.toe).transform(m_blast.Transform)
 
                                                                    ' Relies on Inflate having added an entry for every
                                                                    ' distinct explosive in the charges. The dictionary
@@ -532,7 +532,7 @@ Public Class AdvancedIsosurfaceForm
             .ReadOnly = True,
             .AutoSizeMode = ColumnAutoSizeMode.Fill,
             .MinimumWidth = 75})
-        Me.IsoDistanceGridControl.PrimaryGrid.Columns.Add(New StromaSuperGrid.Columns.ColumnDouble(My.Resources.UI_Strings.str_Isodistance) With _
+        Me.IsoDistanceGridControl.PrimaryGrid.Columns.Add(New CalteNor.StromaSuperGrid.Columns.ColumnDouble(My.Resources.UI_Strings.str_Isodistance) With _
           {.DataPropertyName = "Distance",
           .ReadOnly = False,
           .AutoSizeMode = ColumnAutoSizeMode.Fill,

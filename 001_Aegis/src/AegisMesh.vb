@@ -114,6 +114,25 @@ Public Class AegisMesh
 
     Private ReadOnly m_formatVersions As New Dictionary(Of Integer, Integer) From {{71, 1}}
 
+    ''' <summary>
+    ''' The mesh made fit to keep (after a merge): duplicate points joined, triangles without area
+    ''' dropped and normals turned outwards, with this mesh's name, colour, source, type and group.
+    ''' Nothing when no triangle is left.
+    ''' </summary>
+    Public Function Process() As AegisMesh
+        Dim cleaned = withDuplicatePointsRemoved()
+        If cleaned.triangleIndices Is Nothing Then Return Nothing
+        Dim kept = Enumerable.Range(0, cleaned.triangleIndices.Length).Where(
+            Function(i)
+                Dim tri = cleaned.Triangle(i)
+                Return (tri(1) - tri(0)).crossProduct(tri(2) - tri(0)).magnitude() > 0.000000000001
+            End Function).Select(Function(i) cleaned.triangleIndices(i)).ToList()
+        If kept.Count = 0 Then Return Nothing
+        Dim result As New UUBase.Common.Math.Geometry.Mesh(cleaned.points, kept)
+        result.OrientNormalsOutwards()
+        Return New AegisMesh(result, Color, Id, SourceFile, Type) With {.GroupName = GroupName}
+    End Function
+
     Public Shadows Sub writeToStream(outputStream As Stream, saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
         MyBase.writeToStream(outputStream, saveAsReleaseVersion)
         Dim bw = New BinaryWriter(outputStream)

@@ -255,7 +255,7 @@ Public Class AngleDisplayReportItem
 
         Dim colorNames = [Enum].GetNames(GetType(KnownColor))
 
-        For index = 0 To colorNames.Length - 1
+        For index As Integer = 0 To colorNames.Length - 1
             Dim candidate = Drawing.Color.FromName(colorNames(index))
             If candidate.ToArgb() = value.ToArgb() Then
                 result = candidate

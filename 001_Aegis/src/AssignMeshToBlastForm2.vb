@@ -355,7 +355,7 @@ Partial Public Class AssignMeshToBlastForm2
             Me.WarningLabel1.Visible = True
 
             Me.WarningLabel1.Message = texts
-            Me.WarningLabel1.Image = If(errors, NotificationLabel.ImageType.Warning, NotificationLabel.ImageType.Info)
+            Me.WarningLabel1.Image = If(errors, NotificationLabel.ImageType.Warning, NotificationLabel.ImageType.Information)
             Me.WarningLabel1.ImageTextSpacing = 5
             Me.WarningLabel1.ImageSizing = NotificationLabel.ImageSize.Medium
 

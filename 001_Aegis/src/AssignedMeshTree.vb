@@ -15,8 +15,8 @@ Public Class AssignedMeshTree
         ''' <summary>The ring under its local name, marked with its assignment colour.</summary>
         Sub New(ByVal ring As RingEntity, color As Color)
             RingEntity = ring
-            Me.Image = UU_GRES.GRES.UniversalCad.Legend.Legend.GetLegendBitmap(DevComponents.DotNetBar.eSymbolSet.Mathematical8ClosedFill, color, Color.Black, 16, 16)
-            Me.Text = ring.LocalName
+            Me.Image = ColorSwatch(color)
+            Me.Text = ring.Id
         End Sub
     End Class
 
@@ -26,10 +26,20 @@ Public Class AssignedMeshTree
         ''' <summary>The mesh under its name, marked with its colour.</summary>
         Sub New(ByVal mesh As AegisMesh)
             Me.Mesh = mesh
-            Me.Image = UU_GRES.GRES.UniversalCad.Legend.Legend.GetLegendBitmap(DevComponents.DotNetBar.eSymbolSet.Mathematical8ClosedFill, mesh.BaseColor, Color.Black, 16, 16)
-            Me.Text = mesh.Name
+            Me.Image = ColorSwatch(mesh.Color)
+            Me.Text = mesh.Id
         End Sub
     End Class
+
+    ''' <summary>A 16-pixel square of the colour with a black border, the image of a node.</summary>
+    Private Shared Function ColorSwatch(c As Color) As Bitmap
+        Dim bmp As New Bitmap(16, 16)
+        Using g = Graphics.FromImage(bmp), b As New SolidBrush(c)
+            g.FillRectangle(b, 2, 2, 12, 12)
+            g.DrawRectangle(Pens.Black, 2, 2, 12, 12)
+        End Using
+        Return bmp
+    End Function
 
     Private _AssignedMeshes As List(Of MeshNode)
     Private _AssignedRings As List(Of RingNode)

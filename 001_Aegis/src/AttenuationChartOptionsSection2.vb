@@ -7,6 +7,27 @@ Public Class AttenuationChartOptionsSection2
 
     Private chart_control As DoubleLogChartControl
 
+    ''' <summary>
+    ''' The options page of an attenuation chart: its look as it stands is kept (Revert puts it
+    ''' back) and the pickers edit the chart directly.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, chart As DoubleLogChartControl)
+        MyBase.New()
+        _global = globalSettings
+        chart_control = chart
+        options = New AttenuationChartOptions With {
+            .AttenuationLineStyle = chart.LineStyleFitSeries, .AttenuationOverlayLineStyle = chart.LineStyleAltFitSeries,
+            .DataPointColor = chart.DataPointColor, .DataPointExcludedColor = chart.ExcludedDataPointColor,
+            .DisplayMetricUnits = chart.DisplayBaseUnits, .ShowMinorGridLines = chart.ShowMinorGridlines, .ShowLegend = chart.ShowLegend1,
+            .YAxisUnits = If(chart.IsPPVShown, AttenuationChartOptions.YAxisType.PPV, AttenuationChartOptions.YAxisType.Stress),
+            .isAxisNumberFormatNormal = chart.UseAxisCommaFormatting}.Clone()
+        cbo_units.Initialize(GetType(UnitEnumerations.GeneralUnitType), If(chart.DisplayBaseUnits, UnitEnumerations.GeneralUnitType.Metric, UnitEnumerations.GeneralUnitType.Imperial))
+        cbo_yaxis_units.Initialize(GetType(AttenuationChartOptions.YAxisType), options.YAxisUnits)
+        AddHandler cbo_units.SelectedIndexChanged, AddressOf cbo_units_ValueChanged
+        AddHandler cbo_yaxis_units.SelectedIndexChanged, AddressOf cbo_yaxis_units_ValueChanged
+        UpdateBindings()
+    End Sub
+
     Public Sub UpdateBindings()
 
         ' Each binding list is cleared before a new binding is added, because WinForms rejects a

@@ -1,4 +1,5 @@
 Imports UUBase.Extensions
+Imports UUBase.Common.Math.Units
 
 Partial Public Class AttenuationControl
     Inherits ControlledControl
@@ -38,7 +39,7 @@ Partial Public Class AttenuationControl
             DoubleLogChartControl1.LineSetList.Add(Controller.AttenuationModel.OverlayAttenuationLineData)
             ' Count - 1 is the overlay line just added above, so only the overlay gets the tag and
             ' the main line stays untagged.
-            DoubleLogChartControl1.LineSetList(DoubleLogChartControl1.LineSetList.Count - 1).NameTag = AppConstants.ControllerPropertyNames.AttenuationLineTagString
+            DoubleLogChartControl1.LineSetList(DoubleLogChartControl1.LineSetList.Count - 1).NameTag = AttenuationOverlayTag
         End If
 
         DoubleLogChartControl1.UpdatePlot()
@@ -273,7 +274,7 @@ Partial Public Class AttenuationControl
         ' still leaves simple entry selected.
         cbo_data_entry.SelectedIndex = 1
 
-        Dim filepath = Common.UserPrompts.OpenFileDialogPrompt(Nothing, My.Resources.UI_Strings.str_Open1, AppConstants.AttenuationModel, ProjectConstants.DefaultAttenuationFolderPath)
+        Dim filepath = Common.UserPrompts.OpenFileDialogPrompt(Nothing, My.Resources.UI_Strings.str_Open1, AttenuationFileFilter, ProjectConstants.DefaultAttenuationFolderPath)
 
         Try
 
@@ -399,7 +400,7 @@ Partial Public Class AttenuationControl
             If .ShowDialog() <> DialogResult.OK Then Return 'check user confirmation
 
             ' The file is written with tab separators, the same as the spreadsheet copy.
-            CopyDataToString(Convert.ToChar(Keys.Tab), Me.Controller.AttenuationModel).Save(.FileName)
+            IO.File.WriteAllText(.FileName, CopyDataToString(Convert.ToChar(Keys.Tab), Me.Controller.AttenuationModel).ToString())
 
         End With
 
@@ -427,5 +428,156 @@ Partial Public Class AttenuationControl
         My.Computer.Clipboard.SetText(data_string.ToString)
 
     End Sub
+
+#Region "Controller, construction and the values shown"
+
+    ''' <summary>The name tag of the overlay line on the chart.</summary>
+    Private Const AttenuationOverlayTag As String = "Overlay"
+    ''' <summary>The files the attenuation data are read from (those Save writes).</summary>
+    Private Shared ReadOnly AttenuationFileFilter As String = String.Format("CSV (*{0})|*{0}", ProjectConstants.DelimitedFileExtension)
+
+    ''' <summary>The calculator this control shows; created on first use, with its change handlers.</summary>
+    Public ReadOnly Property Controller As AttenuationController
+        Get
+            If _controller Is Nothing Then
+                _controller = New AttenuationController
+                AddHandler _controller.PropertyChanged, AddressOf HandleControllerPropertyChanged
+                AddHandler _controller.PropertyChanged, AddressOf AttenuationControl_ControllerPropertyChanged
+            End If
+            Return DirectCast(_controller, AttenuationController)
+        End Get
+    End Property
+
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+
+        If _global IsNot Nothing AndAlso _global.ActiveRepository IsNot Nothing Then
+            cbo_explosive.Initialize(_global.ActiveRepository.Explosives.Items(), DisplayBaseUnits)
+            cbo_rock.Initialize(_global.ActiveRepository.Rocks.Items(), DisplayBaseUnits)
+        End If
+        AddHandler cbo_explosive.SelectedIndexChanged, AddressOf UpdateExplosive
+        AddHandler cbo_rock.SelectedIndexChanged, AddressOf UpdateRock
+        AddHandler cbo_rock.SelectedIndexChanged, AddressOf UpdateRockErrorLabel
+        AddHandler cbo_rock_type.SelectedIndexChanged, AddressOf cbo_rock_type_SelectedIndexChanged
+        AddHandler btn_options.FurtherOptionsClicked, AddressOf btn_options_options_button_clicked
+        AddHandler btn_options.ShowTrailingZerosCheckedChanged, AddressOf btn_options_show_trailing_zeroes_checked_changed
+        AddHandler btn_options.MetricChanged, AddressOf btn_options_metric_checked_changed
+        AddHandler btn_options.MetricUnitsClick, AddressOf UpdateUnits
+        AddHandler btn_options.ImperialUnitsClick, AddressOf UpdateUnits
+        AddHandler btn_options.ProjectUnitsClick, AddressOf UpdateUnits
+        AddHandler btn_options.ControlSpecificUnitsClick, AddressOf UpdateUnits
+        AddHandler btn_show_additional_values.CheckedChanged, AddressOf ShowDetails
+        AddHandler btn_open_rock.Click, AddressOf ShowRockDetail
+        AddHandler DoubleLogChartControl1.MarkerExcluded, AddressOf Chart_MarkerExcluded
+        AddHandler textbox_comments.TextChanged, Sub(s, e) Controller.Comments = textbox_comments.Text
+        AddHandler dui_k_value_intercept.Validated, Sub(s, e) Controller.KValue = dui_k_value_intercept.BaseValue
+        AddHandler dui_k_value_pressure.Validated, Sub(s, e) Controller.KValuePressure = dui_k_value_pressure.BaseValue
+        AddHandler dui_b_value_slope.Validated, Sub(s, e) Controller.BValue = dui_b_value_slope.BaseValue
+        AddHandler dui_overlay_k_value.Validated, Sub(s, e) Controller.KValueOverlay = dui_overlay_k_value.BaseValue
+        AddHandler dui_overlay_k_value_pressure.Validated, Sub(s, e) Controller.KValueOverlayPressure = dui_overlay_k_value_pressure.BaseValue
+        AddHandler dui_overlay_b_value.Validated, Sub(s, e) Controller.BValueOverlay = dui_overlay_b_value.BaseValue
+        AddHandler RockStrengthValueSlider1.PropertyChanged, Sub(s, e) Controller.RockStrengthRangeSelectedValue = RockStrengthValueSlider1.SelectedValue
+
+        AttenuationGrid1.RowBindingList = Controller.RowBindingList
+        UpdateUnitsOfMeasure()
+        AllowEditPPV = True
+        AllowEditOverlayPPV = True
+        UpdateValues()
+    End Sub
+
+    ''' <summary>The intercept and slope the calculator holds (fitted or entered).</summary>
+    Private ReadOnly Property kValue As Double
+        Get
+            Return Controller.KValue
+        End Get
+    End Property
+
+    Private ReadOnly Property bValue As Double
+        Get
+            Return Controller.BValue
+        End Get
+    End Property
+
+    Private _allowEditPPV As Boolean
+    ''' <summary>True: the intercept is typed as a PPV; False: as a stress.</summary>
+    Private Property AllowEditPPV As Boolean
+        Get
+            Return _allowEditPPV
+        End Get
+        Set(value As Boolean)
+            _allowEditPPV = value
+            dui_k_value_intercept.IsInputReadOnly = Not value OrElse Not Controller.IsCustomDataEntry
+            dui_k_value_pressure.IsInputReadOnly = value OrElse Not Controller.IsCustomDataEntry
+        End Set
+    End Property
+
+    Private _allowEditOverlayPPV As Boolean
+    ''' <summary>True: the overlay's intercept is typed as a PPV; False: as a stress.</summary>
+    Private Property AllowEditOverlayPPV As Boolean
+        Get
+            Return _allowEditOverlayPPV
+        End Get
+        Set(value As Boolean)
+            _allowEditOverlayPPV = value
+            dui_overlay_k_value.IsInputReadOnly = Not value
+            dui_overlay_k_value_pressure.IsInputReadOnly = value
+        End Set
+    End Property
+
+    ''' <summary>Shows the calculator's constants and the selected rock's properties in their inputs.</summary>
+    Private Sub UpdateValues()
+        dui_k_value_intercept.BaseValue = Controller.KValue
+        dui_k_value_pressure.BaseValue = Controller.KValuePressure
+        dui_b_value_slope.BaseValue = Controller.BValue
+        dui_overlay_k_value.BaseValue = Controller.KValueOverlay
+        dui_overlay_k_value_pressure.BaseValue = Controller.KValueOverlayPressure
+        dui_overlay_b_value.BaseValue = Controller.BValueOverlay
+        Dim rock = Controller.Rock
+        dui_rock_density.BaseValue = If(rock Is Nothing, Double.NaN, rock.Density)
+        dui_pwave.BaseValue = If(rock Is Nothing, Double.NaN, rock.PWaveVelocity)
+        dui_swave.BaseValue = If(rock Is Nothing, Double.NaN, rock.SWaveVelocity)
+        dui_crack_velocity.BaseValue = If(rock Is Nothing, Double.NaN, rock.CrackVelocity)
+        dui_static_tensile_strength.BaseValue = If(rock Is Nothing, Double.NaN, rock.StaticTensileStrength)
+        dui_static_compressive_strength.BaseValue = If(rock Is Nothing, Double.NaN, rock.StaticCompressiveStrength)
+        dui_dynamic_tensile_strength.BaseValue = If(rock Is Nothing, Double.NaN, rock.DynamicTensileStrength)
+        dui_dynamic_compressive_strength.BaseValue = If(rock Is Nothing, Double.NaN, rock.DynamicCompressiveStrength)
+        Dim explosive = Controller.SelectedExplosive
+        dui_explosive_density.BaseValue = If(explosive Is Nothing, Double.NaN, explosive.LoadedDensity)
+    End Sub
+
+    ''' <summary>Sets every unit input to the control's units (base units when DisplayBaseUnits).</summary>
+    Private Sub UpdateUnitsOfMeasure()
+        ControlExtensions.Initialize({dui_rock_density, dui_explosive_density}, New DensityConverter(1), 1, 0, DisplayBaseUnits, 3)
+        ControlExtensions.Initialize({dui_pwave, dui_swave, dui_crack_velocity}, New VelocityConverter(0), 0, 1, DisplayBaseUnits, 3)
+        ControlExtensions.Initialize({dui_static_compressive_strength, dui_static_tensile_strength, dui_dynamic_compressive_strength, dui_dynamic_tensile_strength}, New PressureConverter(7), 7, 2, DisplayBaseUnits, 2)
+        DoubleLogChartControl1.DisplayBaseUnits = DisplayBaseUnits
+        UpdateValues()
+    End Sub
+
+    ''' <summary>The rock's name on the rock parameters heading.</summary>
+    Private Sub UpdateRockName()
+        lbl_heading_rock_parameters.Text = If(Controller.Rock Is Nothing, String.Empty, Controller.Rock.Name)
+    End Sub
+
+    ''' <summary>In custom entry the rock-strength preset gives the slope; the inputs then show the result.</summary>
+    Private Sub UpdateRockCharacter()
+        If Controller.IsCustomDataEntry Then Controller.SelectedRockTypeIndex = cbo_rock_type.SelectedIndex
+        RockStrengthValueSlider1.Visible = Controller.IsCustomDataEntry AndAlso cbo_rock_type.SelectedIndex <> RockStrengthPresets.RockStrengthType.Custom
+        UpdateValues()
+    End Sub
+
+    Private Sub UpdateRockErrorState()
+        UpdateRockErrorLabel(Me, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>The number of measured points in the data heading.</summary>
+    Private Sub UpdateItemCount()
+        Dim count = If(Controller.RowBindingList Is Nothing, 0, Controller.RowBindingList.Count)
+        lbl_current_pattern_sub_heading.Text = String.Format("{0} ({1})", lbl_current_pattern_sub_heading.Tag, count)
+        UpdateValues()
+    End Sub
+
+#End Region
 
 End Class

@@ -6,6 +6,49 @@ Public Class BME_PropertiesForm
     Private BmeCadController As BMECADViewportController
     Private _scenario As Scenario
 
+    ''' <summary>
+    ''' The switch of the ring highlight and of the zoom bindings: on.
+    ''' </summary>
+    Private Shared ReadOnly SIMULATE As Boolean = True
+
+    ''' <summary>
+    ''' Names of the view port's zoom commands that the zoom buttons bind to.
+    ''' </summary>
+    Private NotInheritable Class Properties
+        Public Const ZoomFitSelection As String = "ZoomFitSelection"
+        Public Const ZoomFitDrawingExtents As String = "ZoomFitDrawingExtents"
+        Public Const ZoomFitVisibleEntities As String = "ZoomFitVisibleEntities"
+        Public Const ZoomFitSelectedEntities As String = "ZoomFitSelectedEntities"
+        Public Const ZoomBox As String = "ZoomBox"
+        Public Const ZoomWindow As String = "ZoomWindow"
+        Public Const PanCommand As String = "PanCommand"
+        Public Const ZoomInCommand As String = "ZoomInCommand"
+        Public Const ZoomOutCommand As String = "ZoomOutCommand"
+        Public Const ZoomCenterCommand As String = "ZoomCenterCommand"
+        Public Const ZoomScaleCommand As String = "ZoomScaleCommand"
+        Public Const ZoomObjectCommand As String = "ZoomObjectCommand"
+        Public Const ZoomPreviousCommand As String = "ZoomPreviousCommand"
+        Public Const ZoomRealTimeCommand As String = "ZoomRealTimeCommand"
+    End Class
+
+    ''' <summary>
+    ''' The properties window of a scenario's block-model evaluation (its tree node's Properties):
+    ''' the evaluated rings and meshes in the tree, the results of the chosen one in the grid, and
+    ''' the scenario's rings with the evaluation's volume meshes in the view port.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, evaluation As BlockModelEvaluationRings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _Rings = evaluation
+        _scenario = evaluation.ParentScenario
+        BmeCadController = New BMECADViewportController(_Rings.GetAllMeshes(), _scenario)
+        ViewportWithOptions1.Controller = BmeCadController
+        DisplayRingsTree.BlockModelEvaluation = _Rings
+        EvaluationResultsGrid.Initialize()
+        EvaluationResultsGrid.BME = _Rings
+        AddHandler Me.HelpButtonClicked, AddressOf BME_PropertiesForm_Help
+    End Sub
+
     Private Sub BME_PropertiesForm_Help(sender As Object, e As System.ComponentModel.CancelEventArgs)
         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_BLOCK_MODEL_EVALUATION_PROPERTIES_WINDOW)
     End Sub
@@ -20,7 +63,7 @@ Public Class BME_PropertiesForm
     Private Sub SetUpZoomDatabinding()
         ' Zoom bindings are registered only when SIMULATE is set.
         If SIMULATE Then
-            With RibbonManager.BindingProperty
+            With _globalBindings.BindingProperty(AegisProperties.CadViewport)
                 Dim cadViewportController = ViewportWithOptions1.CadViewport
                 .Add(cadViewportController, Properties.ZoomFitSelection,
                      Properties.ZoomFitSelection)

@@ -27,7 +27,7 @@ Public Class BMEvaluateControl
         '
         ' Setup specific bounds for display of BM evaluation results
         '
-        dui_default_density.Initialize(New DensityConverter(4), 4, 5, DisplayBaseUnits, 3)
+        ControlExtensions.Initialize(dui_default_density, New DensityConverter(4), 4, 5, DisplayBaseUnits, 3)
 
         ' Replaces the zero minimum set in the designer.
         dui_default_density.MinBaseValue = 0.1

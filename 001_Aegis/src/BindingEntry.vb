@@ -57,6 +57,19 @@ Public Class BindingEntry
 
     Private _NewRotation As Double
 
+    ''' <summary>The row of the planned hole given; its surveyed values are not entered yet (NaN).</summary>
+    Public Sub New(hole As UUBase.Common.Core.Hole)
+        _Hole = hole
+        _NewCollarX = Double.NaN
+        _NewCollarY = Double.NaN
+        _NewCollarZ = Double.NaN
+        _NewToeX = Double.NaN
+        _NewToeY = Double.NaN
+        _NewToeZ = Double.NaN
+        _NewLength = Double.NaN
+        _NewRotation = Double.NaN
+    End Sub
+
     Public ReadOnly Property Hole As UUBase.Common.Core.Hole
         Get
             Return _Hole

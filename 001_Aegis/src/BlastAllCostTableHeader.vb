@@ -9,7 +9,7 @@ Public Class BlastAllCostTableHeader
     Implements ICustomTypeDescriptor
 
     ''' <summary>
-    ''' Lets the collection editor create only RowLabel items.
+    ''' Lets the collection editor create only BlastAllCostTableHeader items.
     ''' </summary>
     Public Class CollectionEditor
         Inherits System.ComponentModel.Design.CollectionEditor
@@ -19,7 +19,7 @@ Public Class BlastAllCostTableHeader
         End Sub
 
         Protected Overrides Function CreateNewItemTypes() As System.Type()
-            Return New Type() {GetType(RowLabel)}
+            Return New Type() {GetType(BlastAllCostTableHeader)}
         End Function
     End Class
 

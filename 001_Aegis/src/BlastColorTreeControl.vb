@@ -536,6 +536,18 @@ Public Class BlastColorTreeControl
         End Set
     End Property
 
+    ''' <summary>The index of the selected blast in Blasts; -1 for none (the form binds its view model's to it).</summary>
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    <Browsable(False)>
+    Public Property SelectedIndex As Integer
+        Get
+            Return If(_selectedBlast Is Nothing OrElse _blasts Is Nothing, -1, _blasts.IndexOf(_selectedBlast))
+        End Get
+        Set
+            If _blasts IsNot Nothing AndAlso Value >= 0 AndAlso Value < _blasts.Count Then SelectedBlast = _blasts(Value)
+        End Set
+    End Property
+
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     <Browsable(False)>
     Public Property ActiveRingSet As RingSet
@@ -701,6 +713,7 @@ Public Class BlastColorTreeControl
             _selectedBlast = node.Blast
 
         End If
+        OnPropertyChanged(NameOf(SelectedIndex))
 
 
     End Sub

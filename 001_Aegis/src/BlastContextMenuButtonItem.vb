@@ -27,8 +27,23 @@ Public Class BlastContextMenuButtonItem
         End Set
     End Property
 
-    Protected Overrides Sub OnClick()
-        MyBase.OnClick()
+    ''' <summary>The item of a blast: clicked, it assigns the selected charges to that blast.</summary>
+    Public Sub New(interactionObject As BlastManagementFormInteractionObject, blast As Blast)
+        MyBase.New()
+        _interaction_object = interactionObject
+        _blast = blast
+        Text = blast.Id
+    End Sub
+
+    ''' <summary>The item that assigns the selected charges to a new blast.</summary>
+    Public Sub New(interactionObject As BlastManagementFormInteractionObject)
+        MyBase.New()
+        _interaction_object = interactionObject
+        Text = My.Resources.UI_Strings.str_Create_New_Blast
+    End Sub
+
+    Protected Overrides Sub OnClick(e As EventArgs)
+        MyBase.OnClick(e)
         ' InteractionObject must be set before a click, because both branches use it.
         If Me.Blast IsNot Nothing Then
             Me.InteractionObject.AssignSelectedChargesToBlast(Me.Blast)

@@ -87,7 +87,7 @@ Public Class BlastContext_AllCostItemsTable
 
             ' The blast name is the first grouping key; columns with no matching cost item name
             ' add no key.
-            Dim headersList = New List(Of String) From {CostStrings.BLAST}
+            Dim headersList = New List(Of String) From {My.Resources.UI_Strings.str_Blast}
 
             For Each t In _headers
 

@@ -58,6 +58,54 @@ Public Class BlastDilutionForm
 
     Private ComputeResolutionValue As Double
 
+    ''' <summary>
+    ''' The break cavity of a blast: the cells inside its break mesh that no void and no earlier
+    ''' blast had opened, with the ore and host rock broken, worked out at the resolution last used
+    ''' for the project's ore (kept in the settings' string map).
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, blast As Blast)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _blast = blast
+        m_ore_volume_broken = blast.OreVolumeBroken
+        m_host_rock_volume_broken = blast.HostRockVolumeBroken
+        m_potential_volume_errors = blast.PotentialVolumeErrors
+        m_break_rock_formation = "BlastDilutionResolution." & If(_global?.ActiveProject?.Ore?.ID, String.Empty)
+
+        Dim stored As Double
+        ComputeResolutionValue = UnitNumericDisplayTextboxResolution.Value
+        If _global IsNot Nothing AndAlso _global.StringMap.ContainsKey(m_break_rock_formation) AndAlso
+           Double.TryParse(_global.StringMap(m_break_rock_formation), NumberStyles.Float, CultureInfo.InvariantCulture, stored) AndAlso stored > 0 Then
+            ComputeResolutionValue = stored
+        End If
+        UnitNumericDisplayTextboxResolution.Value = ComputeResolutionValue
+        UnitNumericDisplayTextboxResolution.DataBindings.Add("Value", Me, COMPUTE_RESOLUTION_PROPERTY_IDENTIFIER, True, DataSourceUpdateMode.OnValidation)
+
+        Dim root As New ProjectTree.NodeClass.ProjectTreeRoot()
+        ProjectTreeControl1.ProjectTree = root
+        BackgroundTreeNode = New BlastCavityTreeNode(blast, globalSettings) With {.Expanded = True}
+        root.add(BackgroundTreeNode)
+        _wireframe_collection_node = New WireframeCollectionNode(globalSettings, True) With {.Expanded = True}
+        root.add(_wireframe_collection_node)
+        _groupNode = New MeshGroupNode(BackgroundTreeNode.Text, _global?.ActiveProject, False)
+
+        AddHandler FormClosing, AddressOf OreBodyForm_Closing
+        AddHandler HelpButtonClicked, AddressOf BlastDilutionForm_HelpButtonClicked
+        AddHandler Shown, AddressOf cadviewportcontrol1_CadItemsAdded
+    End Sub
+
+    ''' <summary>
+    ''' The meshes the cavity is worked out against: the project's voids (openings before the
+    ''' blast) and its ore contacts; the ore and host rock voxels start empty.
+    ''' </summary>
+    Private Sub LoadMeshLists(blast As Blast)
+        Dim project = If(blast?.Scenario?.Project, _global?.ActiveProject)
+        pre_blast_mesh = If(project Is Nothing, New List(Of AegisMesh), Extensions.ProjectExtensions.GetAllMeshesOfType(project, AegisMesh.MeshType.Void))
+        void_mesh = If(project Is Nothing, New List(Of AegisMesh), Extensions.ProjectExtensions.GetAllMeshesOfType(project, AegisMesh.MeshType.Contact))
+        ore_voxels = New List(Of AegisMesh)
+        host_rock_voxels = New List(Of AegisMesh)
+    End Sub
+
     Public Property ComputeResolution As Double
         Set(ByVal value As Double)
             ' Setting the same value does not rebuild. A new value is pushed to the textbox, and
@@ -273,10 +321,10 @@ Public Class BlastDilutionForm
                     _blast.computeTransform()
 
                     Dim pre_blast_mesh_transform As Geometry.Mesh = _blast.BreakMesh.transform(_blast.Transform)
-                    Dim wf_bb = PolylineListExtensions.GetBoundingBoxPoints(_blast.TransformedChargePolylines)
+                    Dim wf_bb = _blast.TransformedChargePolylines.GetBoundingBoxPoints()
                     Dim bm_bb As Tuple(Of Point3, Point3) = pre_blast_mesh_transform.BoundingBox
 
-                    Dim bb As Tuple(Of Point3, Point3) = Point3ListExtensions.boundingBox({wf_bb.Item1, wf_bb.Item2, bm_bb.Item1, bm_bb.Item2})
+                    Dim bb As Tuple(Of Point3, Point3) = Point3Extensions.boundingBox({wf_bb.Item1, wf_bb.Item2, bm_bb.Item1, bm_bb.Item2})
 
                     ' Only the grid origin goes back to world coordinates. The cells are stepped
                     ' from it along v1, v2 and v3.

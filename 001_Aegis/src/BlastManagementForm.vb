@@ -11,6 +11,14 @@ Public Class BlastManagementForm
     Private _viewModel As BlastManagementFormViewModel
 #End Region
 #Region "Initialization"
+    ''' <summary>The blast management window of the project's active scenario and ring set.</summary>
+    Public Sub New(globalSettings As GlobalSettings, project As Project)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _viewModel = New BlastManagementFormViewModel(globalSettings, project)
+        LoadComponent()
+    End Sub
+
     ''' <summary>
     ''' Wires the views, bindings and tree events to the view model. It must run after _viewModel is
     ''' set.

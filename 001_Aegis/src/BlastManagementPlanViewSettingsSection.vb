@@ -13,6 +13,12 @@ Public Class BlastManagementPlanViewSettingsSection
 
     Private _settings As BlastManagementPlanViewSettings
 
+    Public Sub New(gs As GlobalSettings, settings As BlastManagementPlanViewSettings)
+        MyBase.New(gs, settings)
+        _settings = settings
+        InitializeControls()
+    End Sub
+
     ''' <summary>
     ''' Exposes the grid node so callers can select the grid page directly.
     ''' </summary>
@@ -60,7 +66,7 @@ Public Class BlastManagementPlanViewSettingsSection
         ' appears in OnRingMarkerCalculationChanged and
         ' OnRingMarkerPositionSettingsPropertyChanged, so all three must change together.
         dui_ring_marker_fixed_width.IsInputReadOnly = _settings.RingMarkerPositionSettings.HowToCalculateRingMarker <> 0
-        dui_ring_marker_fixed_width.Initialize(New UUBase.Common.Math.Units.LengthConverter(1), 1, 3, ActiveProject.Metric, 2)
+        ControlExtensions.Initialize(dui_ring_marker_fixed_width, New UUBase.Common.Math.Units.LengthConverter(1), 1, 3, _global.ActiveProject.Metric, 2)
         lbl_fixed_marker_length.Enabled = Not (dui_ring_marker_fixed_width.IsInputReadOnly)
 
         UpdateRelativeHolesControls(_settings.HolePositionSettings.HolePositionMode)
@@ -92,7 +98,7 @@ Public Class BlastManagementPlanViewSettingsSection
         If _settings IsNot Nothing Then dui_slot_hole_scale.DataBindings.Add(NameOf(dui_slot_hole_scale.BaseValue), _settings.HolePositionSettings, "", True, DataSourceUpdateMode.OnPropertyChanged)
 
         chk_show_hole_ids.DataBindings.Clear()
-        If _settings IsNot Nothing Then chk_show_hole_ids.DataBindings.Add(NameOf(chk_show_hole_ids.Checked), _settings.HolesLabelsStyle, NameOf(_settings.HolesLabelsStyle.ShowHoleLabels), True, DataSourceUpdateMode.OnPropertyChanged)
+        If _settings IsNot Nothing Then chk_show_hole_ids.DataBindings.Add(NameOf(chk_show_hole_ids.Checked), _settings.HolesLabelsStyle, NameOf(_settings.HolesLabelsStyle.ShowHoleIDLabel), True, DataSourceUpdateMode.OnPropertyChanged)
 
         chk_show_blast_ids.DataBindings.Clear()
         If _settings IsNot Nothing Then chk_show_blast_ids.DataBindings.Add(NameOf(chk_show_blast_ids.Checked), _settings.HolesLabelsStyle, "", True, DataSourceUpdateMode.OnPropertyChanged)
@@ -101,22 +107,22 @@ Public Class BlastManagementPlanViewSettingsSection
         If _settings IsNot Nothing Then chk_show_ring_labels.DataBindings.Add(NameOf(chk_show_ring_labels.Checked), _settings.RingLabelSettings, NameOf(_settings.RingLabelSettings.Show), True, DataSourceUpdateMode.OnPropertyChanged)
 
         chk_grid_show.DataBindings.Clear()
-        ' chk_grid_show and chk_grid_visible are both bound to DrawGrid, so the overlays tab and
+        ' chk_grid_show and chk_grid_visible are both bound to the grid settings' ShowGridLines, so the overlays tab and
         ' the grid tab show the same state. Enabled follows DrawDatabaseObjects, which means the
         ' grid, compass and scale checkboxes are greyed out while that flag is False.
-        If _settings IsNot Nothing Then chk_grid_show.DataBindings.Add(NameOf(chk_grid_show.Checked), _settings, NameOf(_settings.DrawGrid), True, DataSourceUpdateMode.OnPropertyChanged)
+        If _settings IsNot Nothing Then chk_grid_show.DataBindings.Add(NameOf(chk_grid_show.Checked), _settings.GridDisplaySettings, NameOf(_settings.GridDisplaySettings.ShowGridLines), True, DataSourceUpdateMode.OnPropertyChanged)
         If _settings IsNot Nothing Then chk_grid_show.DataBindings.Add(NameOf(chk_grid_show.Enabled), _settings, NameOf(_settings.DrawDatabaseObjects), True, DataSourceUpdateMode.OnPropertyChanged)
 
         chk_grid_visible.DataBindings.Clear()
         If _settings IsNot Nothing Then
-            chk_grid_visible.DataBindings.Add(NameOf(chk_grid_visible.Checked), _settings, NameOf(_settings.DrawGrid), True, DataSourceUpdateMode.OnPropertyChanged)
+            chk_grid_visible.DataBindings.Add(NameOf(chk_grid_visible.Checked), _settings.GridDisplaySettings, NameOf(_settings.GridDisplaySettings.ShowGridLines), True, DataSourceUpdateMode.OnPropertyChanged)
         End If
         If _settings IsNot Nothing Then
             chk_grid_visible.DataBindings.Add(NameOf(chk_grid_visible.Enabled), _settings, NameOf(_settings.DrawDatabaseObjects), True, DataSourceUpdateMode.OnPropertyChanged)
         End If
 
         chk_compass.DataBindings.Clear()
-        If _settings IsNot Nothing Then chk_compass.DataBindings.Add(NameOf(chk_compass.Checked), _settings, NameOf(_settings.DrawCompassRose), True, DataSourceUpdateMode.OnPropertyChanged)
+        If _settings IsNot Nothing Then chk_compass.DataBindings.Add(NameOf(chk_compass.Checked), _settings.CompassSettings, NameOf(_settings.CompassSettings.Show), True, DataSourceUpdateMode.OnPropertyChanged)
         If _settings IsNot Nothing Then chk_compass.DataBindings.Add(NameOf(chk_compass.Enabled), _settings, NameOf(_settings.DrawDatabaseObjects), True, DataSourceUpdateMode.OnPropertyChanged)
 
         chk_scale.DataBindings.Clear()
@@ -200,7 +206,7 @@ Public Class BlastManagementPlanViewSettingsSection
     ''' edited.
     ''' </summary>
     Private Sub OnRingMarkerCalculationChanged(sender As Object, e As EventArgs)
-        _settings.RingMarkerPositionSettings.HowToCalculateRingMarker = CInt(cbo_how_to_calc_ring_markers.SelectedEnumValue)
+        _settings.RingMarkerPositionSettings.HowToCalculateRingMarker = Convert.ToInt32(cbo_how_to_calc_ring_markers.SelectedEnumValue)
 
         dui_ring_marker_fixed_width.IsInputReadOnly = _settings.RingMarkerPositionSettings.HowToCalculateRingMarker <> 0
         lbl_fixed_marker_length.Enabled = Not (dui_ring_marker_fixed_width.IsInputReadOnly)

@@ -4,6 +4,12 @@ Public Class BlastManagementRingViewSettingsSection
 
     Private objBlastManagementRingsViewSettings As BlastManagementRingViewSettings
 
+    Public Sub New(gs As GlobalSettings, settings As BlastManagementRingViewSettings)
+        MyBase.New(gs, settings)
+        objBlastManagementRingsViewSettings = settings
+        InitializeControls()
+    End Sub
+
 
     ''' <summary>
     ''' Expects objBlastManagementRingsViewSettings to be set, since it is used without a Nothing

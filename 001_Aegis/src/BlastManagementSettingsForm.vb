@@ -5,15 +5,24 @@ Imports calmeZo.UI.Controls.Timing
 
 Partial Public Class BlastManagementSettingsForm
 
-    Private m_blast_settings As MineManagement.BlastManagementFormSettings
+    Private m_blast_settings As BlastManagementFormSettings
+
+    ''' <summary>The options window of the blast management views: the ring view's page, then the plan view's.</summary>
+    Public Sub New(gs As GlobalSettings, settings As BlastManagementFormSettings, planSection As BlastManagementPlanViewSettingsSection, ringSection As BlastManagementRingViewSettingsSection)
+        MyBase.New(gs)
+        m_blast_settings = settings
+        _subSections.Add(ringSection)
+        _subSections.Add(planSection)
+        AddControls()
+    End Sub
     ''' <summary>
     ''' Both factories build both sections from the same settings object, so either page can be
     ''' reached in the tree. They differ only in which page is selected first and which branch
     ''' starts collapsed.
     ''' </summary>
-    Public Shared Function CreatePlanViewSettingsForm(gs As GlobalSettings, settings As MineManagement.BlastManagementFormSettings) As BlastManagementSettingsForm
-        Dim ring_section = New MineManagement.BlastManagementRingViewSettingsSection(gs, settings.RingViewSettings)
-        Dim plan_section = New MineManagement.BlastManagementPlanViewSettingsSection(gs, settings.PlanViewSettings)
+    Public Shared Function CreatePlanViewSettingsForm(gs As GlobalSettings, settings As BlastManagementFormSettings) As BlastManagementSettingsForm
+        Dim ring_section = New BlastManagementRingViewSettingsSection(gs, settings.RingViewSettings)
+        Dim plan_section = New BlastManagementPlanViewSettingsSection(gs, settings.PlanViewSettings)
 
         Dim form = New BlastManagementSettingsForm(gs, settings, plan_section, ring_section)
         form.AdvTree1.SelectedNode = plan_section.node_parent
@@ -21,9 +30,9 @@ Partial Public Class BlastManagementSettingsForm
 
         Return form
     End Function
-    Public Shared Function CreateRingViewSettingsForm(gs As GlobalSettings, settings As MineManagement.BlastManagementFormSettings) As BlastManagementSettingsForm
-        Dim ring_section = New MineManagement.BlastManagementRingViewSettingsSection(gs, settings.RingViewSettings)
-        Dim plan_section = New MineManagement.BlastManagementPlanViewSettingsSection(gs, settings.PlanViewSettings)
+    Public Shared Function CreateRingViewSettingsForm(gs As GlobalSettings, settings As BlastManagementFormSettings) As BlastManagementSettingsForm
+        Dim ring_section = New BlastManagementRingViewSettingsSection(gs, settings.RingViewSettings)
+        Dim plan_section = New BlastManagementPlanViewSettingsSection(gs, settings.PlanViewSettings)
 
         Dim form = New BlastManagementSettingsForm(gs, settings, plan_section, ring_section)
         form.AdvTree1.SelectedNode = ring_section.node_parent
@@ -64,7 +73,7 @@ Partial Public Class BlastManagementSettingsForm
 
             ' The stored defaults become a freshly constructed settings object. That object is
             ' then loaded back so the form shows the cleared values at once.
-            GlobalSettings.DefaultObjectSettings.Project.BlastManagement.Load(New MineManagement.BlastManagementFormSettings())
+            GlobalSettings.DefaultObjectSettings.Project.BlastManagement.Load(New BlastManagementFormSettings())
             m_blast_settings.Load(GlobalSettings.DefaultObjectSettings.Project.BlastManagement)
         End If
     End Sub

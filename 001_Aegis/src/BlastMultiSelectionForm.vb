@@ -4,6 +4,16 @@ Public Class BlastMultiSelectionForm
     Private selected_blast As Blast
     Public Property SelectedBlasts As List(Of Blast)
 
+    ''' <summary>A pick of the scenario's blasts (the given one ticked), under the title, confirmed with the OK text.</summary>
+    Public Sub New(globalSettings As GlobalSettings, scenario As Scenario, selectedBlast As Blast, title As String, okText As String)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        m_ActiveS = scenario
+        selected_blast = selectedBlast
+        Me.Text = title
+        btn_ok.Text = okText
+    End Sub
+
     Private Sub InitializationBlastsTree() Handles MyBase.Load
         ' Charges are refreshed first because the tree hides a blast's checkbox when it has no
         ' charges.

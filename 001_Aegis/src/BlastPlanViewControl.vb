@@ -18,6 +18,12 @@ Public Class BlastPlanViewControl
 	Private _displaySettings As BlastManagementPlanViewSettings
 	Private _controller As BlastPlanViewControlViewModel
 
+	''' <summary>The plan view of the blast management window, drawn by a BlastPlanView.</summary>
+	Public Sub New()
+		InitializeComponent()
+		SceneRenderer = New BlastPlanView()
+	End Sub
+
 	''' <summary>
 	''' Gets the display settings of the blast plan view control
 	''' </summary>

@@ -596,7 +596,7 @@ Public Class BlastPlanViewItem
     Protected _CompassLocation As SectionRenderer2D.CompassLocationChoices
     Protected _minimumHoleSize As Single   ' The minimum hole dimension to draw on the screen - in pixels
     Protected _explosiveOpacity As Double
-    Protected _section2d As CadRenderer2d
+    Protected _section2d As SectionRenderer2D
     Protected _UseExplosiveColors As Boolean
     Protected _TimingTextFont As Drawing.Font
     Protected _TimingTextOffset As Point

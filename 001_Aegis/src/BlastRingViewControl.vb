@@ -13,6 +13,13 @@ Imports Aegis.My.Resources
 
 Public Class BlastRingViewControl
 
+    ''' <summary>The ring view of the blast management window, drawn by a BlastRingView.</summary>
+    Public Sub New()
+        InitializeComponent()
+        SceneRenderer = New BlastRingView()
+        BindElements()
+    End Sub
+
     Private DisplaySettings_ As BlastManagementRingViewSettings
 
     Public Property DisplaySettings As BlastManagementRingViewSettings
@@ -115,7 +122,7 @@ Public Class BlastRingViewControl
 
         With btn_ring
             .DataBindings.Clear()
-            .DataBindings.Add(New Binding("Text", ViewModel, "ActiveRing.Name", True, DataSourceUpdateMode.OnPropertyChanged))
+            .DataBindings.Add(New Binding("Text", ViewModel, "ActiveRing.Id", True, DataSourceUpdateMode.OnPropertyChanged))
             .DataBindings.Add(New Binding("DisplayItems", ViewModel, "Rings", True, DataSourceUpdateMode.OnPropertyChanged))
         End With
 

@@ -59,7 +59,7 @@ Public Module BlockModelEvaluationRingsExtensions
             ' With no core_entity every ring counts. Otherwise only rings whose item is that exact
             ' reference count.
             If core_entity IsNot Nothing AndAlso meshres.AssociatedItem IsNot core_entity Then Continue For
-            total_volume += meshres.GetMeshResults.Tonnage
+            total_volume += meshres.MeshResultsList.Sum(Function(m) m.Tonnage)
         Next
         Return total_volume
     End Function
@@ -69,7 +69,7 @@ Public Module BlockModelEvaluationRingsExtensions
         Dim total_volume As Double = 0.0
         For Each meshres As RingMeshResults In bme.Evaluations
             If core_entity IsNot Nothing AndAlso meshres.AssociatedItem IsNot core_entity Then Continue For
-            total_volume += meshres.GetMeshResults.Volume
+            total_volume += meshres.MeshResultsList.Sum(Function(m) m.Volume)
         Next
         Return total_volume
     End Function

@@ -14,7 +14,7 @@ Public Class BlockModelEvaluationTree
         ''' <summary>The evaluated feature under its ID, marked with its evaluation colour.</summary>
         Public Sub New(feature As UUBase.Common.Core.Interfaces.ICoreEntity, color As Color)
             AssociatedFeature = feature
-            Me.Image = UU_GRES.GRES.UniversalCad.Legend.Legend.GetLegendBitmap(DevComponents.DotNetBar.eSymbolSet.Mathematical8ClosedFill, color, Color.Black, 16, 16)
+            Me.Image = ColorSwatch(color)
             Me.Text = If(feature Is Nothing, String.Empty, feature.ID)
         End Sub
 
@@ -28,11 +28,21 @@ Public Class BlockModelEvaluationTree
         ''' <summary>The results of one mesh, under the mesh's name.</summary>
         Public Sub New(meshResults As MeshResults)
             AssociatedMeshResults = meshResults
-            Me.Text = If(meshResults Is Nothing OrElse meshResults.VolumeMesh Is Nothing, String.Empty, meshResults.VolumeMesh.Name)
+            Me.Text = If(meshResults Is Nothing OrElse meshResults.VolumeMesh Is Nothing, String.Empty, meshResults.VolumeMesh.Id)
         End Sub
 
     End Class
 #End Region
+
+    ''' <summary>A 16-pixel square of the colour with a black border, the image of a node.</summary>
+    Private Shared Function ColorSwatch(c As Color) As Bitmap
+        Dim bmp As New Bitmap(16, 16)
+        Using g = Graphics.FromImage(bmp), b As New SolidBrush(c)
+            g.FillRectangle(b, 2, 2, 12, 12)
+            g.DrawRectangle(Pens.Black, 2, 2, 12, 12)
+        End Using
+        Return bmp
+    End Function
 
 #Region "Private members"
     Private _meshResultsNode As List(Of MeshResultsNode)

@@ -19,8 +19,9 @@ Public Class BlockModelNode
 
     Public Sub New(project As Project)
 
-        ' The project must not be Nothing. Its BlockModel becomes the node object.
-        MyBase.New(project.BlockModel)
+        ' The project must not be Nothing. Its BlockModel becomes the node object (its Tag).
+        MyBase.New()
+        Me.Tag = project.BlockModel
 
         _project = project
         _blockModel = project.BlockModel
@@ -33,7 +34,7 @@ Public Class BlockModelNode
 
         ' The entity is cached here and read by Enabled and Visible. A later replacement is picked
         ' up only if this runs again.
-        _blockModelEntity = _blockModel.BlockModelEntity
+        _blockModelEntity = CType(_blockModel.BlockModelEntity, BlockModelEntity)
 
     End Sub
 
@@ -66,7 +67,7 @@ Public Class BlockModelNode
 
     Public Overrides ReadOnly Property Status As AbstractProjectTreeNode.StatusTypes
         Get
-            Return StatusTypes.OwnedByActive
+            Return StatusTypes.OkStatus
         End Get
     End Property
 

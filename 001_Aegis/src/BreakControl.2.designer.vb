@@ -85,7 +85,7 @@ Partial Class BreakControl
         Me.panel_sts = New DevComponents.DotNetBar.PanelEx()
         Me.lbl_error_sts = New DevComponents.DotNetBar.LabelX()
         Me.Label2 = New DevComponents.DotNetBar.LabelX()
-        Me.dui_static_tensile_strength = New Aegis.StaticTensileStrengthInput()
+        Me.dui_static_tensile_strength = New CalteNor.DoubleUnitInput3()
         Me.PanelEx2 = New DevComponents.DotNetBar.PanelEx()
         Me.lbl_error_rock = New DevComponents.DotNetBar.LabelX()
         Me.btn_open_rock = New Aegis.OpenRockDatabaseButton()

@@ -11,43 +11,43 @@ Partial Public Class BreakControl
         ' again without binding one property twice; WinForms throws when two bindings in a
         ' collection target the same property.
         Me.DataBindings.Clear()
-        ' The control's own HoleDiameterUnitCharge is bound with formatting disabled, unlike
-        ' the child inputs below.
-        Me.DataBindings.Add(New Binding(NameOf(Controller.HoleDiameterUnitCharge), Controller, NameOf(Controller.HoleDiameterUnitCharge), False, DataSourceUpdateMode.OnPropertyChanged))
+        ' The control's own Text (its page title) follows the calculator's name, with formatting
+        ' disabled, unlike the child inputs below.
+        Me.DataBindings.Add(New Binding(NameOf(Text), Controller, NameOf(Controller.Name), False, DataSourceUpdateMode.OnPropertyChanged))
         dui_hole_diameter.DataBindings.Clear()
-        dui_hole_diameter.DataBindings.Add(New Binding(NameOf(dui_hole_diameter.BaseValue), Controller, NameOf(Controller.HoleDiameterUnitCharge), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_hole_diameter.DataBindings.Add(New Binding(NameOf(dui_hole_diameter.BaseValue), Controller, NameOf(Controller.HoleDiameter), True, DataSourceUpdateMode.OnPropertyChanged))
 
         dui_spacing.DataBindings.Clear()
-        dui_spacing.DataBindings.Add(New Binding(NameOf(dui_spacing.BaseValue), Controller, NameOf(Controller.WholeSpacing), True, DataSourceUpdateMode.OnPropertyChanged))
-        ' Visible uses a plain Binding on WholeSpacingOverlap while TabStop goes through
+        dui_spacing.DataBindings.Add(New Binding(NameOf(dui_spacing.BaseValue), Controller, NameOf(Controller.Spacing), True, DataSourceUpdateMode.OnPropertyChanged))
+        ' Visible uses a plain Binding on CalculateSpacingOverlap while TabStop goes through
         ' NegateBinding on the same property.
-        dui_spacing.DataBindings.Add(New Binding(NameOf(dui_spacing.Visible), Controller, NameOf(Controller.WholeSpacingOverlap)))
-        dui_spacing.DataBindings.Add(New NegateBinding(NameOf(dui_spacing.TabStop), Controller, NameOf(Controller.WholeSpacingOverlap)))
+        dui_spacing.DataBindings.Add(New Binding(NameOf(dui_spacing.Visible), Controller, NameOf(Controller.CalculateSpacingOverlap)))
+        dui_spacing.DataBindings.Add(New NegateBinding(NameOf(dui_spacing.TabStop), Controller, NameOf(Controller.CalculateSpacingOverlap)))
 
         dui_burden.DataBindings.Clear()
         '' dui_burden is replaced with the setting value of 'spacing' if spacing overlap is on. So we need to flip this condition
-        dui_burden.DataBindings.Add(New Binding(NameOf(dui_burden.BaseValue), Controller, NameOf(Controller.WholeBurden), True, DataSourceUpdateMode.OnPropertyChanged))
-        dui_burden.DataBindings.Add(New Binding(NameOf(dui_burden.Visible), Controller, NameOf(Controller.WholeBurdenOverlap)))
-        dui_burden.DataBindings.Add(New NegateBinding(NameOf(dui_burden.TabStop), Controller, NameOf(Controller.WholeBurdenOverlap)))
+        dui_burden.DataBindings.Add(New Binding(NameOf(dui_burden.BaseValue), Controller, NameOf(Controller.Burden), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_burden.DataBindings.Add(New Binding(NameOf(dui_burden.Visible), Controller, NameOf(Controller.CalculateBurdenOverlap)))
+        dui_burden.DataBindings.Add(New NegateBinding(NameOf(dui_burden.TabStop), Controller, NameOf(Controller.CalculateBurdenOverlap)))
 
         dui_current_pattern_sb_ratio.DataBindings.Clear()
-        dui_current_pattern_sb_ratio.DataBindings.Add(New Binding(NameOf(dui_current_pattern_sb_ratio.BaseValue), Controller, NameOf(Controller.CurrentPatternSbRatio), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_current_pattern_sb_ratio.DataBindings.Add(New Binding(NameOf(dui_current_pattern_sb_ratio.BaseValue), Controller, NameOf(Controller.SBRatio), True, DataSourceUpdateMode.OnPropertyChanged))
 
         dui_burden_overlap.PreventativeEndorse = AddressOf isNewBurdenOverlapValid
         dui_burden_overlap.DataBindings.Clear()
-        dui_burden_overlap.DataBindings.Add(New Binding(NameOf(dui_burden_overlap.BaseValue), Controller, NameOf(Controller.WholeBurdenOverlap), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_burden_overlap.DataBindings.Add(New Binding(NameOf(dui_burden_overlap.BaseValue), Controller, NameOf(Controller.BurdenOverlap), True, DataSourceUpdateMode.OnPropertyChanged))
         dui_burden_overlap.DataBindings.Add(New NegateBinding(NameOf(dui_burden_overlap.TabStop), Controller, NameOf(Controller.CalculateSpacingOverlap)))
         dui_burden_overlap.DataBindings.Add(New Binding(NameOf(dui_burden_overlap.Visible), Controller, NameOf(Controller.CalculateSpacingOverlap)))
-        dui_burden_overlap.DataBindings.Add(New Binding(NameOf(dui_burden_overlap.Enabled), Controller, NameOf(Controller.CalculateBurdenOverlap)))
+        dui_burden_overlap.DataBindings.Add(New Binding(NameOf(dui_burden_overlap.IsInputReadOnly), Controller, NameOf(Controller.CalculateBurdenOverlap)))
         dui_burden_overlap.DataBindings.Add(New NegateBinding(NameOf(dui_burden_overlap.Enabled), Controller, NameOf(Controller.CalculateSpacingOverlap)))
 
         dui_hole_spacing_overlap.PreventativeEndorse = AddressOf isNewSpacingOverlapValid
         dui_hole_spacing_overlap.DataBindings.Clear()
-        dui_hole_spacing_overlap.DataBindings.Add(New Binding(NameOf(dui_hole_spacing_overlap.BaseValue), Controller, NameOf(Controller.WholeSpacingOverlap), True, DataSourceUpdateMode.OnPropertyChanged))
-        dui_hole_spacing_overlap.DataBindings.Add(New NegateBinding(NameOf(dui_hole_spacing_overlap.TabStop), Controller, NameOf(Controller.WholeBurdenOverlap)))
-        dui_hole_spacing_overlap.DataBindings.Add(New Binding(NameOf(dui_hole_spacing_overlap.Visible), Controller, NameOf(Controller.WholeBurdenOverlap)))
-        dui_hole_spacing_overlap.DataBindings.Add(New Binding(NameOf(dui_hole_spacing_overlap.Enabled), Controller, NameOf(Controller.CalculateBurdenOverlap)))
-        dui_hole_spacing_overlap.DataBindings.Add(New NegateBinding(NameOf(dui_hole_spacing_overlap.Enabled), Controller, NameOf(Controller.WholeBurdenOverlap)))
+        dui_hole_spacing_overlap.DataBindings.Add(New Binding(NameOf(dui_hole_spacing_overlap.BaseValue), Controller, NameOf(Controller.SpacingOverlap), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_hole_spacing_overlap.DataBindings.Add(New NegateBinding(NameOf(dui_hole_spacing_overlap.TabStop), Controller, NameOf(Controller.CalculateBurdenOverlap)))
+        dui_hole_spacing_overlap.DataBindings.Add(New Binding(NameOf(dui_hole_spacing_overlap.Visible), Controller, NameOf(Controller.CalculateBurdenOverlap)))
+        dui_hole_spacing_overlap.DataBindings.Add(New Binding(NameOf(dui_hole_spacing_overlap.IsInputReadOnly), Controller, NameOf(Controller.CalculateSpacingOverlap)))
+        dui_hole_spacing_overlap.DataBindings.Add(New NegateBinding(NameOf(dui_hole_spacing_overlap.Enabled), Controller, NameOf(Controller.CalculateSpacingOverlap)))
 
         dui_charge_diameter.DataBindings.Clear()
         dui_charge_diameter.DataBindings.Add(New Binding(NameOf(dui_charge_diameter.BaseValue), Controller, "", True, DataSourceUpdateMode.OnPropertyChanged))
@@ -96,24 +96,24 @@ Partial Public Class BreakControl
         dui_thermochemical_pressure.DataBindings.Clear()
         dui_thermochemical_pressure.DataBindings.Add(New Binding(NameOf(dui_thermochemical_pressure.BaseValue), Controller.ExplosiveProperties, "", True, DataSourceUpdateMode.OnPropertyChanged))
         dui_break_radius.DataBindings.Clear()
-        dui_break_radius.DataBindings.Add(New Binding(NameOf(dui_break_radius.BaseValue), Controller, NameOf(Controller.HoleDiameterUnitCharge), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_break_radius.DataBindings.Add(New Binding(NameOf(dui_break_radius.BaseValue), Controller, NameOf(Controller.BreakRadius), True, DataSourceUpdateMode.OnPropertyChanged))
 
         textbox_comments.DataBindings.Clear()
         textbox_comments.DataBindings.Add(New Binding(NameOf(textbox_comments.Text), Controller, NameOf(Controller.Comments), True, DataSourceUpdateMode.OnPropertyChanged))
 
 
         CircleOverlapFigure1.DataBindings.Clear()
-        ' The figure's relative overlap follows the spacing overlap input control rather than
+        ' The figure's spacing overlap follows the spacing overlap input control rather than
         ' the controller, so it tracks the value that input shows.
-        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure1.RelativeOverlap), dui_hole_spacing_overlap, NameOf(dui_hole_spacing_overlap.BaseValue), True, DataSourceUpdateMode.OnPropertyChanged))
-        ' The figure's radius, offset and overlap come from the controller, and only the
-        ' relative overlap comes from an input control.
-        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure1.Radius), Controller, NameOf(Controller.HoleDiameterUnitCharge), True, DataSourceUpdateMode.OnPropertyChanged))
-        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure1.Offset), Controller, NameOf(Controller.WholeSpacing), True, DataSourceUpdateMode.OnPropertyChanged))
-        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure1.Overlap), Controller, NameOf(Controller.WholeOverlap), True, DataSourceUpdateMode.OnPropertyChanged))
-        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure1.DisplayChainedUnitSymbols), Controller, NameOf(Controller.DisplayChainedUnitSymbols), True, DataSourceUpdateMode.OnPropertyChanged))
-        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure1.DisplayBaseUnits), Controller, NameOf(Controller.DisplayBaseUnits), True, DataSourceUpdateMode.OnPropertyChanged))
-        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure1.LengthTargetUnit), Controller, NameOf(Controller.LengthTargetUnit), True, DataSourceUpdateMode.OnPropertyChanged))
+        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure1.SpacingOverlap), dui_hole_spacing_overlap, NameOf(dui_hole_spacing_overlap.BaseValue), True, DataSourceUpdateMode.OnPropertyChanged))
+        ' The figure's radius, spacing, burden, burden overlap and digits come from the
+        ' controller, and only the spacing overlap comes from an input control. Its length unit
+        ' is set with the display units (UpdateDataSources, DataUnitsChanged).
+        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure1.TrueRadius), Controller, NameOf(Controller.BreakRadius), True, DataSourceUpdateMode.OnPropertyChanged))
+        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure1.TrueSpacing), Controller, NameOf(Controller.Spacing), True, DataSourceUpdateMode.OnPropertyChanged))
+        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure1.TrueBurden), Controller, NameOf(Controller.Burden), True, DataSourceUpdateMode.OnPropertyChanged))
+        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure1.BurdenOverlap), Controller, NameOf(Controller.BurdenOverlap), True, DataSourceUpdateMode.OnPropertyChanged))
+        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure1.DisplayedDigits), Controller, NameOf(Controller.NumDecimalDigits), True, DataSourceUpdateMode.OnPropertyChanged))
 
     End Sub
 
@@ -207,11 +207,11 @@ Partial Public Class BreakControl
         ' Units is assigned first because the Custom and Unknown checks at the end read it.
         Units = btn_options.Units
 
-        FormatDisplayedDatabaseUnits()
+        UpdateComponentProperties()
 
         ControlExtensions.ShowUnitSelectors(Me, btn_options.ShowUnitSelectors)
         ' The overlap figure gets millimetres under base units and inches otherwise.
-        CircleOverlapFigure1.LengthTargetUnit = If(DisplayBaseUnits, AllowedLengthUnit.mm, AllowedLengthUnit.inch)
+        CircleOverlapFigure1.LengthTargetUnit = If(DisplayBaseUnits, CInt(UUBase.Common.Math.Units.Length.Unit.Millimeter), CInt(UUBase.Common.Math.Units.Length.Unit.Inch))
         chart_break_extent.DisplayBaseUnits = DisplayBaseUnits
         chart_variance.DisplayBaseUnits = DisplayBaseUnits
         ' The main model and the variations are fetched once and shared by the grid and both

@@ -37,7 +37,7 @@ Partial Class BreakControl
     Friend WithEvents dui_pwave As CalteNor.DoubleUnitInput3
     Friend WithEvents cbo_rock As RockComboBox
     Friend WithEvents Label3 As DevComponents.DotNetBar.LabelX
-    Friend WithEvents dui_static_tensile_strength As StaticTensileStrengthInput
+    Friend WithEvents dui_static_tensile_strength As CalteNor.DoubleUnitInput3
     Friend WithEvents dui_rock_density As CalteNor.DoubleUnitInput3
     Friend WithEvents dui_dynamic_tensile_strength As CalteNor.DoubleUnitInput3
     Friend WithEvents dui_crack_velocity As CalteNor.DoubleUnitInput3

@@ -2,6 +2,7 @@ Imports System.ComponentModel
 Imports CalteNor
 Imports UUBase.Common.Core
 Imports UUBase.Common.Math.Units
+Imports UUBase.Common.Core.Break
 
 Partial Public Class BreakControl
     Inherits ControlledControl
@@ -70,7 +71,7 @@ Partial Public Class BreakControl
         ' empty and get no selection handlers.
         If _global IsNot Nothing Then
             cbo_explosive.Initialize(_global.ActiveRepository.Explosives.Items(), DisplayBaseUnits)
-            AddHandler cbo_explosive.SelectedIndexChanged, AddressOf OnExplosiveChanged
+            AddHandler cbo_explosive.SelectedIndexChanged, AddressOf OnExplosiveSelectionChanged
 
             cbo_rock.Initialize(_global.ActiveRepository.Rocks.Items(), DisplayBaseUnits)
             AddHandler cbo_rock.SelectedIndexChanged, AddressOf RockChanged
@@ -106,5 +107,141 @@ Partial Public Class BreakControl
 
         CircleOverlapFigure1.LengthTargetUnit = If(DisplayBaseUnits, 1, 3)
     End Sub
+
+    ''' <summary>
+    ''' The radial break calculator of the workbook (start screen): the settings fill the explosive
+    ''' and rock pickers and the units, the inputs are bound to a new BreakController and its first
+    ''' calculation is shown.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New()
+        InitializeComponent()
+        AddHandler btn_show_additional_values.CheckedChanged, AddressOf OnShowRockStrengths
+        AddHandler btn_options.MetricUnitsClick, AddressOf DataUnitsChanged
+        AddHandler btn_options.ImperialUnitsClick, AddressOf DataUnitsChanged
+        AddHandler btn_options.ProjectUnitsClick, AddressOf DataUnitsChanged
+        AddHandler btn_options.ControlSpecificUnitsClick, AddressOf DataUnitsChanged
+        AddHandler btn_options.ShowTrailingZerosCheckedChanged, AddressOf ShowTrailingZeros
+        AddHandler btn_increase_digits.Click, AddressOf IncrementDecimals
+        AddHandler btn_copy.CopyCSVClick, AddressOf CopyToClipboardSemicolon
+        AddHandler dui_burden.PushButtonClick, AddressOf OnBurdenOverlapOn
+        AddHandler dui_static_tensile_strength.PushButtonClick, Sub(sender As Object, e As EventArgs) SetStrengthEnabledState(Not dui_static_tensile_strength.PushButtonChecked)
+        Me.GlobalSettings = globalSettings
+        FormatSpreadsheetGeneral()
+    End Sub
+
+    ''' <summary>The controller recalculated: the variation grid and both charts show the new break.</summary>
+    Private Sub OnCalculationsUpdated(sender As Object, e As EventArgs)
+        Dim lMainBreakModel As BreakModel2 = Controller.GetMainBreakModel()
+        Dim lBreaksList As Dictionary(Of String, BreakModel2) = Controller.GetBreakModelVariations()
+        VariationValuesGrid.UpdateBreakCalculatorGrid(lBreaksList)
+        UpdateBreakExtentChart(lMainBreakModel)
+        UpdateVarianceChart(lBreaksList)
+    End Sub
+
+    Private Sub UpdateCalculations()
+        Controller.UpdateCalculations()
+    End Sub
+
+    Private Sub RockChanged(sender As Object, e As EventArgs)
+        Controller.SetDatabaseRock(cbo_rock.SelectedRock)
+    End Sub
+
+    ''' <summary>The strength picker chooses the break model variation (index 2 is the mean).</summary>
+    Private Sub cbo_break_values_SelectedFitValueChanged(sender As Object, e As EventArgs)
+        Controller.SelectedBreakModelVariationIndex = cbo_strength_values.SelectedIndex
+    End Sub
+
+    ''' <summary>Break radii of the zones of the calculated break.</summary>
+    Private Sub UpdateBreakExtentChart(mainBreakModel As BreakModel2)
+        chart_break_extent.ClearChart()
+        If mainBreakModel Is Nothing Then Return
+        chart_break_extent.AddBreakZoneFitSeries(mainBreakModel, BreakController.Title)
+    End Sub
+
+    ''' <summary>Tonnages of the zones, one series per rock strength variation.</summary>
+    Private Sub UpdateVarianceChart(breaks As Dictionary(Of String, BreakModel2))
+        chart_variance.ClearChart()
+        If breaks Is Nothing Then Return
+        For Each variation In breaks
+            chart_variance.AddFitSeries(variation.Value, variation.Key)
+        Next
+    End Sub
+
+#Region "Validation"
+
+    ''' <summary>A burden overlap that would give a pattern with spacing below burden is refused.</summary>
+    Private Function isNewBurdenOverlapValid(value As Double) As UUBase.Common.String.Message
+        Dim overlapCalculator As New UUBase.Common.Core.Break.OverlapCalculatorModel(Controller.BreakRadius, Controller.Spacing, Controller.Burden, Controller.SpacingOverlap, value, Controller.CalculateSpacingOverlap, Controller.CalculateBurdenOverlap)
+        Return OverlapMessage(overlapCalculator, My.Resources.UI_Strings.str_Cannot_update_the_burden_overlap_to, value, dui_burden_overlap)
+    End Function
+
+    Private Function isNewSpacingOverlapValid(value As Double) As UUBase.Common.String.Message
+        Dim overlapCalculator As New UUBase.Common.Core.Break.OverlapCalculatorModel(Controller.BreakRadius, Controller.Spacing, Controller.Burden, value, Controller.BurdenOverlap, Controller.CalculateSpacingOverlap, Controller.CalculateBurdenOverlap)
+        Return OverlapMessage(overlapCalculator, My.Resources.UI_Strings.str_Cannot_update_the_spacing_overlap_to, value, dui_hole_spacing_overlap)
+    End Function
+
+    Private Function OverlapMessage(overlapCalculator As UUBase.Common.Core.Break.OverlapCalculatorModel, format As String, value As Double, input As DoubleUnitInput3) As UUBase.Common.String.Message
+        ' 0.9999 rather than 1 leaves room for rounding: a square pattern passes.
+        If UUBase.Common.Core.Break.BasicPattern.CalculateSBRatio(overlapCalculator.PatternSpacing, overlapCalculator.PatternBurden) < 0.9999 Then
+            Dim shown As Double = If(input.UnitConverter Is Nothing, value, input.UnitConverter.ConvertFromBase(value))
+            Return New UUBase.Common.String.Message(String.Format(format, shown, input.DisplayUnitString), UUBase.Common.String.Message.MessageType.Error)
+        End If
+        Return New UUBase.Common.String.Message(String.Empty, UUBase.Common.String.Message.MessageType.None)
+    End Function
+
+#End Region
+
+#Region "Clipboard"
+
+    ''' <summary>
+    ''' The inputs (name, value in base units) and then the break of each strength variation
+    ''' (crush, shatter, minimum, pattern and maximum tonnages), one row a line, columns separated
+    ''' by the delimiter.
+    ''' </summary>
+    Private Sub CopySpreadsheetFormattedText(delimiter As Char)
+        Dim text As New System.Text.StringBuilder()
+        For Each input As KeyValuePair(Of String, DoubleUnitInput3) In ClipboardInputs()
+            text.Append(input.Key).Append(delimiter).Append(input.Value.BaseValue.ToString(Globalization.CultureInfo.InvariantCulture)).AppendLine()
+        Next
+        Dim breaks As Dictionary(Of String, BreakModel2) = Controller.GetBreakModelVariations()
+        If breaks IsNot Nothing AndAlso breaks.Count > 0 Then
+            text.AppendLine(String.Join(delimiter, {String.Empty, My.Resources.UI_Strings.str_Crush, My.Resources.UI_Strings.str_Shatter,
+                                                    My.Resources.UI_Strings.str_Minimum3, My.Resources.UI_Strings.str_Pattern, My.Resources.UI_Strings.str_Maximum3}))
+            For Each variation In breaks
+                Dim b As BreakModel2 = variation.Value
+                text.AppendLine(String.Join(delimiter, {variation.Key, b.CrushZoneTonnage.ToString(), b.ShatterZoneTonnage.ToString(),
+                                                        b.MinimumBreakTonnage.ToString(), b.PatternBreakTonnage.ToString(), b.MaximumBreakTonnage.ToString()}))
+            Next
+        End If
+        ' Clipboard.SetText refuses an empty string.
+        If text.Length > 0 Then Clipboard.SetText(text.ToString())
+    End Sub
+
+    ''' <summary>
+    ''' Reads back the input lines of a copy (name, delimiter tab or semicolon, value in base
+    ''' units): each input whose name begins a line takes its value. Other lines are skipped.
+    ''' </summary>
+    Private Sub PasteFromClipboard()
+        If Not Clipboard.ContainsText() Then Return
+        Dim inputs As Dictionary(Of String, DoubleUnitInput3) = ClipboardInputs()
+        For Each line In Clipboard.GetText().Split({ControlChars.CrLf, ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
+            Dim cells As String() = line.Split({ControlChars.Tab, ";"c})
+            Dim value As Double
+            If cells.Length >= 2 AndAlso inputs.ContainsKey(cells(0)) AndAlso
+               Double.TryParse(cells(1), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, value) Then
+                inputs(cells(0)).BaseValue = value
+            End If
+        Next
+    End Sub
+
+    Private Function ClipboardInputs() As Dictionary(Of String, DoubleUnitInput3)
+        Return New Dictionary(Of String, DoubleUnitInput3) From {
+            {NameOf(BreakController.HoleDiameter), dui_hole_diameter},
+            {NameOf(BreakController.Spacing), dui_spacing},
+            {NameOf(BreakController.Burden), dui_burden}}
+    End Function
+
+#End Region
 
 End Class

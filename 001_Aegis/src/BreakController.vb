@@ -14,6 +14,31 @@ Imports UUBase
 Public Class BreakController
     Inherits AbstractCalculatorController
 
+    Public Sub New()
+    End Sub
+
+    ''' <summary>The radial break calculator as a saved workbook kept it.</summary>
+    Public Sub New(holeDiameter As Double, spacing As Double, burden As Double, explosive As Explosive,
+                   calculateSpacingOverlap As Boolean, calculateBurdenOverlap As Boolean, spacingOverlap As Double, burdenOverlap As Double,
+                   rock As Rock, useCustomSTS As Boolean, customSTS As Double, selectedVariationIndex As Integer,
+                   strengthVariationController As StrengthVariationGridController, comments As String, name As String)
+        If strengthVariationController IsNot Nothing Then _strengthVariationController = strengthVariationController
+        Me.HoleDiameter = holeDiameter
+        Me.Spacing = spacing
+        Me.Burden = burden
+        Me.CalculateSpacingOverlap = calculateSpacingOverlap
+        Me.CalculateBurdenOverlap = calculateBurdenOverlap
+        Me.SpacingOverlap = spacingOverlap
+        Me.BurdenOverlap = burdenOverlap
+        SetDatabaseExplosive(explosive)
+        SetDatabaseRock(rock)
+        Me.UseCustomStaticTensileStrength = useCustomSTS
+        SetCustomStaticTensileStrength(customSTS)
+        Me.SelectedBreakModelVariationIndex = selectedVariationIndex
+        Me.Comments = comments
+        Me.Name = name
+    End Sub
+
 #Region "Properties"
     Public Shared Title As String = My.Resources.UI_Strings.str_Radial_Break
 

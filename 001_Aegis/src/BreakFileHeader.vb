@@ -23,6 +23,18 @@ Public Class BreakFileHeader
 
     End Sub
 
+    Public Sub New()
+    End Sub
+
+    Public Sub New(fileName As String, owner As String, lastModified As Date, createdDate As Date, lastOpened As Date, fullPath As String)
+        Me.FileName = fileName
+        Me.Owner = owner
+        Me.LastModified = lastModified
+        Me.CreatedDate = createdDate
+        Me.LastOpened = lastOpened
+        Me.FullPath = fullPath
+    End Sub
+
     Private pFileName As String
 
     ''' <summary>

@@ -171,7 +171,7 @@ Public Class BreakMeshNode
         ' Only viewable, visible and color changes refresh the node.
         Select Case e.PropertyName
 
-            Case NameOf(Mesh.Currently_Viewable)
+            Case "Currently_Viewable"
                 ' Update
                 Update()
 

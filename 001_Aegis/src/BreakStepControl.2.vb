@@ -39,7 +39,7 @@ Partial Public Class BreakStepControl
                 ' into inputs that already have their units.
                 Call InitializeControl()
 
-                LoadInputValues()
+                SetEnableDisableState()
 
             End If
         End Set
@@ -73,6 +73,35 @@ Partial Public Class BreakStepControl
         AddHandler cbo_strength_values.SelectedFitValueChanged, AddressOf OnCalculateNewBreakingValuesWithNewSelectedStrengthValues
 
         CircleOverlapFigure1.LengthTargetUnit = If(DisplayBaseUnits, 1, 3)
+    End Sub
+
+    ''' <summary>New results of the calculator: the variation grid and both charts follow.</summary>
+    Private Sub OnCalculationsUpdated(sender As Object, e As EventArgs)
+        Dim variation_results = Controller.GetBreakModelVariations()
+        VariationValuesGrid.UpdateBreakCalculatorGrid(variation_results)
+        update_summary_results(Controller.GetMainBreakModel())
+        update_variation_results(variation_results)
+    End Sub
+
+    ''' <summary>The strength picker chooses the break model variation (position 2 is the mean).</summary>
+    Private Sub OnCalculateNewBreakingValuesWithNewSelectedStrengthValues(sender As Object, e As EventArgs)
+        Controller.SelectedBreakModelVariationIndex = cbo_strength_values.SelectedIndex
+    End Sub
+
+    ''' <summary>Break radii of the zones of the calculated break.</summary>
+    Private Sub update_summary_results(mainBreakModel As UUBase.Common.Core.Break.BreakModel2)
+        chart_break_extent.ClearChart()
+        If mainBreakModel Is Nothing Then Return
+        chart_break_extent.AddBreakZoneFitSeries(mainBreakModel, BreakStepController.Title)
+    End Sub
+
+    ''' <summary>Tonnages of the zones, one series per rock strength variation.</summary>
+    Private Sub update_variation_results(breaks As Dictionary(Of String, UUBase.Common.Core.Break.BreakModel2))
+        chart_variance.ClearChart()
+        If breaks Is Nothing Then Return
+        For Each variation In breaks
+            chart_variance.AddFitSeries(variation.Value, variation.Key)
+        Next
     End Sub
 
     Private Sub UpdateAllControlsWithBaseUnits()

@@ -34,14 +34,14 @@ Partial Public Class BreakStepControl
         ' Spacing is editable only while CalculateSpacingOverlap is True. The spacing overlap
         ' input below gets the negated state, so exactly one of the two accepts input at a time.
         dui_spacing.DataBindings.Add(New Binding(SystemPropertyNames.EnabledState, Controller, NameOf(Controller.CalculateSpacingOverlap)))
-        dui_spacing.DataBindings.Add(New NegateBinding(NameOf(CalteNor.DataUnitInput.ReadOnlyState), Controller, NameOf(Controller.CalculateSpacingOverlap)))
+        dui_spacing.DataBindings.Add(New NegateBinding(NameOf(CalteNor.DoubleUnitInput3.IsInputReadOnly), Controller, NameOf(Controller.CalculateSpacingOverlap)))
 
         dui_burden.DataBindings.Clear()
         dui_burden.DataBindings.Add(New Binding(SystemPropertyNames.DataValue, Controller, SystemPropertyNames.Burden, True, DataSourceUpdateMode.OnPropertyChanged))
         ' This mirrors the spacing pair: burden is editable only while CalculateBurdenOverlap is
         ' True, and the burden overlap input takes the opposite state.
         dui_burden.DataBindings.Add(New Binding(SystemPropertyNames.EnabledState, Controller, NameOf(Controller.CalculateBurdenOverlap)))
-        dui_burden.DataBindings.Add(New NegateBinding(NameOf(CalteNor.DataUnitInput.ReadOnlyState), Controller, NameOf(Controller.CalculateBurdenOverlap)))
+        dui_burden.DataBindings.Add(New NegateBinding(NameOf(CalteNor.DoubleUnitInput3.IsInputReadOnly), Controller, NameOf(Controller.CalculateBurdenOverlap)))
 
         dui_current_pattern_sb_ratio.DataBindings.Clear()
         dui_current_pattern_sb_ratio.DataBindings.Add(New Binding(SystemPropertyNames.DataValue, Controller, SystemPropertyNames.CurrentPatternSBRatio, True, DataSourceUpdateMode.OnPropertyChanged))
@@ -53,7 +53,7 @@ Partial Public Class BreakStepControl
         dui_burden_overlap.DataBindings.Clear()
         dui_burden_overlap.DataBindings.Add(New Binding(SystemPropertyNames.DataValue, Controller, SystemPropertyNames.BurdenOverlap, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_burden_overlap.DataBindings.Add(New NegateBinding("", Controller, NameOf(Controller.CalculateBurdenOverlap)))
-        dui_burden_overlap.DataBindings.Add(New Binding(NameOf(CalteNor.DataUnitInput.ReadOnlyState), Controller, NameOf(Controller.CalculateBurdenOverlap)))
+        dui_burden_overlap.DataBindings.Add(New Binding(NameOf(CalteNor.DoubleUnitInput3.IsInputReadOnly), Controller, NameOf(Controller.CalculateBurdenOverlap)))
         ' The overlap input also receives the controller's Spacing through Other. The spacing
         ' overlap input below gets the same value.
         dui_burden_overlap.DataBindings.Add(New Binding(NameOf(CalteNor.DataUnitInput.Other), Controller, NameOf(Controller.Spacing)))
@@ -63,7 +63,7 @@ Partial Public Class BreakStepControl
         dui_hole_spacing_overlap.DataBindings.Clear()
         dui_hole_spacing_overlap.DataBindings.Add(New Binding(SystemPropertyNames.DataValue, Controller, SystemPropertyNames.SpacingOverlap, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_hole_spacing_overlap.DataBindings.Add(New NegateBinding("", Controller, NameOf(Controller.CalculateSpacingOverlap)))
-        dui_hole_spacing_overlap.DataBindings.Add(New Binding(NameOf(CalteNor.DataUnitInput.ReadOnlyState), Controller, NameOf(Controller.CalculateSpacingOverlap)))
+        dui_hole_spacing_overlap.DataBindings.Add(New Binding(NameOf(CalteNor.DoubleUnitInput3.IsInputReadOnly), Controller, NameOf(Controller.CalculateSpacingOverlap)))
         dui_hole_spacing_overlap.DataBindings.Add(New Binding(NameOf(CalteNor.DataUnitInput.Other), Controller, NameOf(Controller.Spacing)))
         dui_hole_spacing_overlap.DataBindings.Add(New NegateBinding(SystemPropertyNames.EnabledState, Controller, NameOf(Controller.CalculateSpacingOverlap)))
 
@@ -83,22 +83,22 @@ Partial Public Class BreakStepControl
         dui_time_to_free_face.DataBindings.Add(New Binding(SystemPropertyNames.DataValue, Controller.UnitChargeValues, NameOf(Controller.UnitChargeValues.TimeToFreeFace), True, DataSourceUpdateMode.OnPropertyChanged))
 
         dui_unit_charge_length.DataBindings.Clear()
-        dui_unit_charge_length.DataBindings.Add(New Binding(SystemPropertyNames.DataValue, Controller.UnitChargeValues, NameOf(Controller.UnitChargeValues.Length), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_unit_charge_length.DataBindings.Add(New Binding(SystemPropertyNames.DataValue, Controller.UnitChargeValues, NameOf(Controller.UnitChargeValues.UnitChargeLength), True, DataSourceUpdateMode.OnPropertyChanged))
 
         dui_unit_charge_volume.DataBindings.Clear()
-        dui_unit_charge_volume.DataBindings.Add(New Binding(SystemPropertyNames.DataValue, Controller.UnitChargeValues, NameOf(Controller.UnitChargeValues.Volume), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_unit_charge_volume.DataBindings.Add(New Binding(SystemPropertyNames.DataValue, Controller.UnitChargeValues, NameOf(Controller.UnitChargeValues.UnitChargeVolume), True, DataSourceUpdateMode.OnPropertyChanged))
 
         dui_unit_charge_weight.DataBindings.Clear()
-        dui_unit_charge_weight.DataBindings.Add(New Binding(SystemPropertyNames.DataValue, Controller.UnitChargeValues, NameOf(Controller.UnitChargeValues.Weight), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_unit_charge_weight.DataBindings.Add(New Binding(SystemPropertyNames.DataValue, Controller.UnitChargeValues, NameOf(Controller.UnitChargeValues.UnitChargeWeight), True, DataSourceUpdateMode.OnPropertyChanged))
 
         dui_unit_charge_energy.DataBindings.Clear()
-        dui_unit_charge_energy.DataBindings.Add(New Binding(SystemPropertyNames.DataValue, Controller.UnitChargeValues, NameOf(Controller.UnitChargeValues.Energy), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_unit_charge_energy.DataBindings.Add(New Binding(SystemPropertyNames.DataValue, Controller.UnitChargeValues, NameOf(Controller.UnitChargeValues.UnitChargeEnergy), True, DataSourceUpdateMode.OnPropertyChanged))
 
         dui_internal_surface_area.DataBindings.Clear()
-        dui_internal_surface_area.DataBindings.Add(New Binding(SystemPropertyNames.DataValue, Controller.UnitChargeValues, NameOf(Controller.UnitChargeValues.InternalSurfaceArea), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_internal_surface_area.DataBindings.Add(New Binding(SystemPropertyNames.DataValue, Controller.UnitChargeValues, NameOf(Controller.UnitChargeValues.UnitChargeInternalArea), True, DataSourceUpdateMode.OnPropertyChanged))
 
         dui_impulse_force.DataBindings.Clear()
-        dui_impulse_force.DataBindings.Add(New Binding(SystemPropertyNames.DataValue, Controller.UnitChargeValues, NameOf(Controller.UnitChargeValues.ImpulseForce), True, DataSourceUpdateMode.OnPropertyChanged))
+        dui_impulse_force.DataBindings.Add(New Binding(SystemPropertyNames.DataValue, Controller.UnitChargeValues, NameOf(Controller.UnitChargeValues.UnitChargeImpluse), True, DataSourceUpdateMode.OnPropertyChanged))
 
         dui_explosive_detonation_pressure.DataBindings.Clear()
         dui_explosive_detonation_pressure.DataBindings.Add(New Binding(SystemPropertyNames.DataValue, Controller.ExplosiveProperties, SystemPropertyNames.DetonationPressure, True, DataSourceUpdateMode.OnPropertyChanged))
@@ -115,10 +115,10 @@ Partial Public Class BreakStepControl
         CircleOverlapFigure1.DataBindings.Clear()
         ' The figure reads the controller's property changes directly, so it redraws whenever any
         ' bound design value changes.
-        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure.HoleDiameter), dui_hole_spacing_overlap, NameOf(CalteNor.DataUnitInput.DisplayValue), True, DataSourceUpdateMode.OnPropertyChanged))
+        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure.HoleDiameter), dui_hole_spacing_overlap, NameOf(CalteNor.DoubleUnitInput3.DisplayValue), True, DataSourceUpdateMode.OnPropertyChanged))
         CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure.ChargeDiameter), Controller, SystemPropertyNames.DataValue, True, DataSourceUpdateMode.OnPropertyChanged))
-        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure.Spacing), Controller, SystemPropertyNames.Spacing, True, DataSourceUpdateMode.OnPropertyChanged))
-        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure.Burden), Controller, SystemPropertyNames.Burden, True, DataSourceUpdateMode.OnPropertyChanged))
+        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure.TrueSpacing), Controller, SystemPropertyNames.Spacing, True, DataSourceUpdateMode.OnPropertyChanged))
+        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure.TrueBurden), Controller, SystemPropertyNames.Burden, True, DataSourceUpdateMode.OnPropertyChanged))
         CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure.SpacingOverlap), Controller, SystemPropertyNames.SpacingOverlap, True, DataSourceUpdateMode.OnPropertyChanged))
         CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure.BurdenOverlap), Controller, SystemPropertyNames.BurdenOverlap, True, DataSourceUpdateMode.OnPropertyChanged))
         CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure.SBRatio), Controller, SystemPropertyNames.CurrentPatternSBRatio, True, DataSourceUpdateMode.OnPropertyChanged))
@@ -187,10 +187,10 @@ Partial Public Class BreakStepControl
         ' unit selectors pick up the new choice.
         Units = btn_options.Units
 
-        rebind_controls()
+        SetEnableDisableState()
         ControlExtensions.ShowUnitSelectors(Me, btn_options.ShowUnitSelectors)
         ' With base units the figure draws lengths in millimetres, otherwise in inches.
-        CircleOverlapFigure1.LengthTargetUnit = If(DisplayBaseUnits, Units.Mm, Units.Inch)
+        CircleOverlapFigure1.LengthTargetUnit = If(DisplayBaseUnits, UUBase.Common.Math.Units.LengthConverter.IDX_mm, UUBase.Common.Math.Units.LengthConverter.IDX_inch)
         chart_break_extent.DisplayBaseUnits = (DisplayBaseUnits)
         chart_variance.DisplayBaseUnits = (DisplayBaseUnits)
         Dim main_break_result = Controller.GetMainBreakModel()
@@ -303,7 +303,7 @@ Partial Public Class BreakStepControl
         filename = Paths.MakeSafeFilename(filename, "_"c)
 
         Dim fileName2 As String
-        fileName2 = Common.UserPrompts.SaveFileDialogPrompt(Nothing, "Select File to save table to", StrExcelExt, filename)
+        fileName2 = Common.UserPrompts.SaveFileDialogPrompt(Nothing, "Select File to save table to", String.Format("CSV (*{0})|*{0}", ProjectConstants.DelimitedFileExtension), filename)
         ' A cancelled dialog returns an empty name, and then nothing is written.
         If String.IsNullOrEmpty(fileName2) Then Exit Sub
         ' The file is comma-delimited, while the copy buttons use tab or semicolon.

@@ -66,7 +66,7 @@ Partial Public Class BreakStepControl
 
 		If Not PatternValidator.isSBRatioEmptyOrValid(value) Then
 			severity = Message.MessageType.Error
-			errorText = Me.PatternValidator.getSBRatioError(value)
+			errorText = PatternValidator.getSBRatioError(value)
 		End If
 
 		Return New Message(errorText, severity)

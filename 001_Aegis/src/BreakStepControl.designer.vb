@@ -34,7 +34,7 @@ Partial Class BreakStepControl
     Friend WithEvents Label2 As DevComponents.DotNetBar.LabelX
     Friend WithEvents Label18 As DevComponents.DotNetBar.LabelX
     Friend WithEvents Label4 As DevComponents.DotNetBar.LabelX
-    Friend WithEvents dui_static_tensile_strength As StaticTensileStrengthInput
+    Friend WithEvents dui_static_tensile_strength As CalteNor.DoubleUnitInput3
     Friend WithEvents dui_static_compressive_strength As CalteNor.DoubleUnitInput3
     Friend WithEvents panel_explosive_parameters As DevComponents.DotNetBar.PanelEx
     Friend WithEvents dui_charge_diameter As CalteNor.DoubleUnitInput3

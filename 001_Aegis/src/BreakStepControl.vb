@@ -102,7 +102,7 @@ Partial Public Class BreakStepControl
         Me.Label4 = New DevComponents.DotNetBar.LabelX()
         Me.dui_static_compressive_strength = New CalteNor.DoubleUnitInput3()
         Me.panel_sts = New DevComponents.DotNetBar.PanelEx()
-        Me.dui_static_tensile_strength = New StaticTensileStrengthInput()
+        Me.dui_static_tensile_strength = New CalteNor.DoubleUnitInput3()
         Me.Label2 = New DevComponents.DotNetBar.LabelX()
         Me.PanelEx2 = New DevComponents.DotNetBar.PanelEx()
         Me.btn_open_rock = New OpenRockDatabaseButton()

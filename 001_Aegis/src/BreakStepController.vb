@@ -6,6 +6,28 @@ Partial Public Class BreakStepController
 
     Public Shared Title As String = My.Resources.UI_Strings.str_Radial_Break
 
+    Public Sub New()
+    End Sub
+
+    ''' <summary>The break step of the blast design workflow as a saved workbook kept it.</summary>
+    Public Sub New(holeDiameter As Double, spacing As Double, burden As Double, calculateSpacingOverlap As Boolean, calculateBurdenOverlap As Boolean,
+                   spacingOverlap As Double, burdenOverlap As Double, useCustomSTS As Boolean, customSTS As Double, selectedVariationIndex As Integer,
+                   strengthVariationController As StrengthVariationGridController, comments As String, name As String)
+        If strengthVariationController IsNot Nothing Then _strengthVariationController = strengthVariationController
+        Me.HoleDiameter = holeDiameter
+        Me.Spacing = spacing
+        Me.Burden = burden
+        Me.CalculateSpacingOverlap = calculateSpacingOverlap
+        Me.CalculateBurdenOverlap = calculateBurdenOverlap
+        Me.SpacingOverlap = spacingOverlap
+        Me.BurdenOverlap = burdenOverlap
+        Me.UseCustomStaticTensileStrength = useCustomSTS
+        SetCustomStaticTensileStrength(customSTS)
+        Me.SelectedBreakModelVariationIndex = selectedVariationIndex
+        Me.Comments = comments
+        Me.Name = name
+    End Sub
+
 #Region "  Local Member Variables  "
 
 #Region "Pattern"
@@ -53,6 +75,15 @@ Partial Public Class BreakStepController
 
     Public Function GetBreakModelVariations() As Dictionary(Of String, UUBase.Common.Core.Break.BreakModel2)
         Return _breakModelVariations
+    End Function
+
+    ''' <summary>
+    ''' The name of the index-th rock strength variation other than the mean (0 and 1 weaker, 2 and
+    ''' 3 stronger), as BreakModel2.StrengthVariations names them; empty outside them.
+    ''' </summary>
+    Public Function GetBreakModelVariationName(index As Integer) As String
+        Dim names = UUBase.Common.Core.Break.BreakModel2.StrengthVariations.Where(Function(v) v.Item2 <> 1.0).Select(Function(v) v.Item1).ToList()
+        Return If(index >= 0 AndAlso index < names.Count, names(index), String.Empty)
     End Function
 
     Public Function GetMainBreakModel() As UUBase.Common.Core.Break.BreakModel2

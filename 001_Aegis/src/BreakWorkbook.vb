@@ -4,6 +4,19 @@ Imports System.ComponentModel
 
 Public Class BreakWorkbook
     Implements INotifyPropertyChanged
+
+    Public Sub New()
+        _Controllers = New ObservableCollection(Of AbstractBaseController)()
+        _removedControllers = New ObservableCollection(Of AbstractBaseController)()
+    End Sub
+
+    ''' <summary>A workbook with its comments, its user and its tab layout, as a saved workbook kept them.</summary>
+    Public Sub New(workbookComments As String, currentUser As String, tabLayoutDefinition As String)
+        Me.New()
+        Me.WorkbookInfo = workbookComments
+        Me.CurrentUser = currentUser
+        Me.TabLayoutDefinition = tabLayoutDefinition
+    End Sub
     ''' <summary>
     ''' This collection has no change handler, so it has no cap, and replacing it neither marks
     ''' the workbook dirty nor notifies.

@@ -105,7 +105,7 @@ Public Class BridgeRingOutlinesForm
         Dim output = Controller.GenerateBridgedMeshes()
 
         If output Is Nothing OrElse output.Count = 0 Then
-            CustomMessageBox.Show(Me, "No meshes were created with these parameters. No changes will be applied.", "No Outlines", MessageType.Information, {CustomMessageBox.OkButton()}, Nothing, Nothing, Nothing, False, FormStartPosition.CenterParent)
+            CustomMessageBox.Show(Me, "No meshes were created with these parameters. No changes will be applied.", "No Outlines", MessageType.Info, {CustomMessageBox.OkButton()}, Nothing, Nothing, Nothing, False, FormStartPosition.CenterParent)
             Return False
         End If
 

@@ -526,7 +526,7 @@ Partial Class BuildLines
         Me.PolylineGrid.DataSource = Nothing
         Me.PolylineGrid.DefaultRowHeight = 0
         Me.PolylineGrid.DisplayBaseUnits = False
-        Me.PolylineGrid.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.Horizontal
+        Me.PolylineGrid.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.HorizontalOnly
         Me.PolylineGrid.GridTitle = Nothing
         Me.PolylineGrid.HScrollOffset = 0
         Me.PolylineGrid.InitialActiveRow = DevComponents.DotNetBar.SuperGrid.RelativeRow.FirstRow

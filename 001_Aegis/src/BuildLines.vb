@@ -288,7 +288,7 @@ Public Class BuildLines
 
         sg.DataSource = Nothing
 
-        sg.BindToDataSource(_constructed_lines)
+        sg.DataSource = _constructed_lines
     End Sub
 
     Private Sub RemoveSelectedLinesButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _

@@ -252,7 +252,7 @@ Public Class BulkOperationsApplyPrimingRulesForm
             Else
                 ' Enumerating a stack yields newest first, so Reverse pushes in execution order.
                 ' Rules, blasts, update leaves the update on top, where it is undone first.
-                For Each Command In sucessfullyExecutedCommands.Reverse()
+                For Each Command As IUndoableCommand In sucessfullyExecutedCommands.Reverse()
                     _executedCommands.Push(Command)
                 Next
 

@@ -46,7 +46,7 @@ Partial Class CADViewScreenCaptor
         Me.CadViewport.CancelContextMenuItemVisible = False
         Me.CadViewport.CursorAnnotation = Nothing
         Me.CadViewport.DisplayBaseUnits = True
-        Me.CadViewport.DisplayHints = UU_CAD.CADViewportControl.CADHintWindowDisplayStatus.Always
+        Me.CadViewport.DisplayHints = UU_CAD.CADViewportControl.CADHintWindowDisplayStatus.Full_CAD_Integration
         resources.ApplyResources(Me.CadViewport, "CadViewport")
         Me.CadViewport.DrawArrowHead = False
         Me.CadViewport.DrawSurface = True

@@ -170,6 +170,10 @@ Partial Public Class ChargeDiametersGrid
     Partial Public Class ColumnButtonPressedEventArgs
         Inherits EventArgs
         Public Property ButtonCell() As DevComponents.DotNetBar.SuperGrid.GridCell
+
+        Public Sub New(buttonCell As DevComponents.DotNetBar.SuperGrid.GridCell)
+            Me.ButtonCell = buttonCell
+        End Sub
     End Class
 
     ''' <summary>

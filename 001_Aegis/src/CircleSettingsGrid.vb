@@ -21,9 +21,9 @@ Public Class CircleSettingsGrid
 
         ' We now add the columns to the GridControl
         gcc_radius = New GridColumnDoubleWithUnits(My.Resources.UI_Strings.str_Radius) With {.DataPropertyName = "Radius"}
-        gcc_radius.UnitConverter = New LengthConverter(geUnitSystem.SI)
-        gcc_radius.DefaultMetricUnit = geUnitSystem.SI
-        gcc_radius.DefaultImperialUnit = geUnitSystem.Imperial
+        gcc_radius.UnitConverter = New LengthConverter(LengthConverter.IDX_m, LengthConverter.IDX_m)
+        gcc_radius.DefaultMetricUnit = LengthConverter.IDX_m
+        gcc_radius.DefaultImperialUnit = LengthConverter.IDX_ft
         gcc_radius.AutoSizeMode = ColumnAutoSizeMode.Fill
         gcc_radius.FillWeight = 100
         gcc_radius.NullString = My.Resources.UI_Strings.str_Actual_Spacing

@@ -18,12 +18,17 @@ Public Class DetonatorComboCellEditorItem
     Public Property Status As String
     Public Const PI_DATABASE_ID = "DatabaseID"
 
+    ''' <summary>An entry for the detonator (Nothing: an entry without one).</summary>
+    Public Sub New(ByVal detonator As Detonator)
+        _DetonatorFacade = New DetonatorComboCellEditorDetonatorFacade(detonator)
+    End Sub
+
     Public ReadOnly Property Name As String
         Get
             ' Without a facade the entry shows an empty name rather than failing.
             If DetonatorFacade Is Nothing Then Return String.Empty
-            Dim statusSuffix = String.Format(Localization.ExpStatusSuffix, Status)
-            Return String.Format(Localization.CombinedDetonatorComboCellEditor_ItemName, DetonatorFacade.ToString, If(String.IsNullOrEmpty(Status), String.Empty, statusSuffix))
+            Dim statusSuffix = String.Format(My.Resources.UI_Strings.ExpStatusSuffix, Status)
+            Return String.Format(My.Resources.UI_Strings.CombinedDetonatorComboCellEditor_ItemName, DetonatorFacade.ToString, If(String.IsNullOrEmpty(Status), String.Empty, statusSuffix))
         End Get
     End Property
 

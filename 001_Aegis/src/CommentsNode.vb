@@ -38,18 +38,15 @@ Public Class CommentsNode
         End If
 
      End Sub
-	Public Overrides Property Enabled As Boolean
+	Public Overrides ReadOnly Property Enabled As Boolean
 		Get
            If TypeOf (_attached_object) Is Scenario Then
               Dim s As Scenario = DirectCast(_attached_object, Scenario)
-              ' Only the project's active scenario shows as enabled; the setter below ignores
-              ' assignments.
+              ' Only the project's active scenario shows as enabled.
               Return s Is s.Project.ActiveScenario
            End If
            Return False
         End Get
-		Set
-		End Set
 	End Property
 
 	Public ReadOnly Property AttachedObject As Object

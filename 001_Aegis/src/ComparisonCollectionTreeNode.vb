@@ -10,6 +10,12 @@ Public Class ComparisonCollectionTreeNode
 
     Private m_globalsettings As GlobalSettings
 
+    ''' <summary>A named group of comparison meshes; read-only mode of the settings disables its action.</summary>
+    Public Sub New(name As String, globalSettings As GlobalSettings)
+        MyBase.New(name)
+        m_globalsettings = globalSettings
+    End Sub
+
     Public ReadOnly Property Actions As IEnumerable(Of ISupportsActions.Action) Implements ISupportsActions.Actions
         Get
             ' Missing global settings count as read-only mode, which turns off the flags passed to

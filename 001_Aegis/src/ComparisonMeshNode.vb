@@ -13,6 +13,14 @@ Public Class ComparisonMeshNode
 	Private _mesh As AegisMesh
 	Private _project As Project
 
+	''' <summary>A node of a mesh the comparison produced, in the project's tree.</summary>
+	Public Sub New(mesh As AegisMesh, project As Project)
+		MyBase.New()
+		_mesh = mesh
+		_project = project
+		If _mesh IsNot Nothing Then AddHandler _mesh.PropertyChanged, AddressOf _Mesh_PropertyChanged
+	End Sub
+
 	''' <summary>
 	''' Update the node when a property of the mesh that it displays changes.
 	''' </summary>

@@ -72,7 +72,7 @@ Partial Public Class CostModelManager
         ' AddHandler attaches again on every call, so SetupTree must run once per form instance,
         ' or each drag and drop event reaches its handler more than once.
         AddHandler Me.AdvTree1.NodeDragFeedback, AddressOf AdvTree1_NodeDragFeedback
-        AddHandler Me.AdvTree1.BeforeNodeDrop, AddressOf AdvTree1_BeforeNodeDrop
+        AddHandler Me.AdvTree1.BeforeNodeDrop, AddressOf AdvTree1_NodeDrop
     End Sub
 
 End Class

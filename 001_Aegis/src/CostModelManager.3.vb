@@ -20,7 +20,7 @@ Partial Public Class CostModelManager
             ' in full under their node.
             While i < subs.Length
                 Dim sub_folder As String = subs(i)
-                Dim new_node As DevComponents.AdvTree.Node = CreateNewDirectoryNode(root_node, New IO.DirectoryInfo(sub_folder).Name)
+                Dim new_node As DevComponents.AdvTree.Node = CreateNewNode(root_node, New IO.DirectoryInfo(sub_folder).Name)
                 CreateFilesFromFolder(sub_folder, new_node)
                 i += 1
             End While
@@ -113,7 +113,7 @@ Partial Public Class CostModelManager
     End Sub
 
     Private Sub cmi_add_folder_Click(sender As Object, e As EventArgs) Handles cmi_add_folder.Click
-        AddFolderNode(AdvTree1.SelectedNode)
+        AddNewFolder(AdvTree1.SelectedNode)
     End Sub
 
     Private Sub cmi_rename_Click(sender As Object, e As EventArgs) Handles cmi_rename.Click
@@ -230,7 +230,7 @@ Partial Public Class CostModelManager
     Public Sub TreeNodeDoubleClicked(ByVal sender As Object, ByVal e As DevComponents.AdvTree.TreeNodeMouseEventArgs) Handles AdvTree1.NodeDoubleClick
         Dim managedItem As CostModelManagedItem = TryCast(e.Node.Tag, CostModelManagedItem)
         If managedItem IsNot Nothing Then
-            OpenModelNode(managedItem)
+            SetupCostModelEditor(managedItem)
         End If
     End Sub
 
@@ -259,7 +259,7 @@ Partial Public Class CostModelManager
     Private Sub cmi_open_Click(sender As Object, e As EventArgs) Handles cmi_open.Click
         For Each n As DevComponents.AdvTree.Node In AdvTree1.SelectedNodes
             If n IsNot Nothing AndAlso TypeOf n.Tag Is CostModelManagedItem Then
-                OpenModelNode(CType(n.Tag, CostModelManagedItem))
+                SetupCostModelEditor(CType(n.Tag, CostModelManagedItem))
             End If
         Next
     End Sub
@@ -269,12 +269,12 @@ Partial Public Class CostModelManager
         If Not String.IsNullOrEmpty(filename) Then
             ' A file chosen outside any known folder gets a directory node created for it. If that
             ' fails, the model is refused.
-            Dim containingNode As DevComponents.AdvTree.Node = FindDirectoryNode(IO.Path.GetDirectoryName(filename), costModelsNode)
+            Dim containingNode As DevComponents.AdvTree.Node = SelectPathNodes(IO.Path.GetDirectoryName(filename), costModelsNode)
             If containingNode Is Nothing Then
-                containingNode = CreateDirectoryNodeForFile(filename)
+                containingNode = SelectPathNode(filename)
             End If
             If containingNode IsNot Nothing Then
-                CreateNewCostModelNode(containingNode, filename, Nothing)
+                AddNewCostModel(containingNode, filename, Nothing)
             Else
                 MessageBox.Show(My.Resources.UI_Strings.str_Cannot_create_new_cost_model_outside, My.Resources.UI_Strings.str_Outside_of_Cost_Model_Directory, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
@@ -288,7 +288,7 @@ Partial Public Class CostModelManager
         ' folder.
         Dim new_filename As String = UUBase.Common.files.Paths.GenerateNewFileName(parent_dir, "CostModel1", ProjectConstants.CostModelExtension)
         Dim filename As String = IO.Path.Combine(parent_dir, new_filename)
-        CreateNewCostModelNode(AdvTree1.SelectedNode, filename, Nothing)
+        AddNewCostModel(AdvTree1.SelectedNode, filename, Nothing)
     End Sub
 
 End Class

@@ -159,7 +159,7 @@ Partial Public Class CostModelManager
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub btn_close_all_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_close_all.Click
-        CloseAllCostModels()
+        UpdateHandlers()
     End Sub 'btn_close_all_Click
 
     ''' <summary>
@@ -169,8 +169,8 @@ Partial Public Class CostModelManager
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub btn_import_cost_model_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_import_cost_model.Click
-        ' Expanding the root node lets the tree show cost model files found under it.
-        ExpandTreeNode(costModelsNode)
+        ' The import goes into the cost models folder (the root node).
+        ImportCostModel(costModelsNode)
     End Sub 'btn_import_cost_model_Click
 
 #End Region
@@ -187,8 +187,8 @@ Partial Public Class CostModelManager
     Private Sub CostModelManager_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
 
         'Close all tabs; if the user keeps any of them open, do not close the form
-        CloseAllCostModels()
-        ' CloseAllCostModels can leave tabs open, and any remaining tab keeps the form open.
+        UpdateHandlers()
+        ' UpdateHandlers (closing every tab) can leave tabs open, and any remaining tab keeps the form open.
         If Me.SuperTabControl1.Tabs.Count > 0 Then
             e.Cancel = True
         End If
@@ -217,7 +217,7 @@ Partial Public Class CostModelManager
     ''' <remarks></remarks>
     Private Sub btn_save_all_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_save_all.Click
         ' Save All starts at the root cost models node, so every loaded model under it is covered.
-        SaveTreeNode(costModelsNode)
+        SaveChildNodes(costModelsNode)
     End Sub 'btn_save_all_Click
 
     ''' <summary>
@@ -251,7 +251,7 @@ Partial Public Class CostModelManager
                 CType(nodeInstance.Tag, CostModelManagedItem).Save()
             End If
             If TypeOf nodeInstance.Tag Is String Then
-                SaveTreeNode(nodeInstance)
+                SaveChildNodes(nodeInstance)
             End If
         Next
     End Sub 'cmi_save_Click
@@ -281,13 +281,13 @@ Partial Public Class CostModelManager
             'Determine the relative path in the browser item tree matching
             'the folder selected in the file dialog box
 
-            Dim saveNode As Node = FindNodeForPath(IO.Path.GetDirectoryName(saveFile),
+            Dim saveNode As Node = SelectPathNodes(IO.Path.GetDirectoryName(saveFile),
                                                         costModelsNode)
 
             If saveNode Is Nothing Then
                 ' If no node exists yet, nodes for the path are created; Nothing here means the
                 ' file lies outside the cost model tree.
-                saveNode = InitializeNodesforPath(saveFile)
+                saveNode = SelectPathNode(saveFile)
             End If
             If saveNode Is Nothing Then
                 Dim result As DialogResult =

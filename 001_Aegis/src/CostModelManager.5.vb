@@ -139,8 +139,8 @@ Partial Public Class CostModelManager
         newNode.Style = ElementStyle1
         selectedNode.Nodes.Add(newNode)
 
-        AddHandler item.PropertyChanged, AddressOf OnaggItemChanged
-        AddHandler item.CostModelItem.PropertyChanged, AddressOf OnCostModelItemPropertyChanged
+        AddHandler item.PropertyChanged, AddressOf costModel_PropertyChanged
+        AddHandler item.CostModelItem.PropertyChanged, AddressOf costModelItem_PropertyChanged
 
         SetupCostModelEditor(item)
 
@@ -268,8 +268,8 @@ Partial Public Class CostModelManager
             tabsToClose.Add(item)
         Next
 
-        For Each tab In tabsToClose
-            tab.Close()
+        For Each tabItem As SuperTabItem In tabsToClose
+            tabItem.Close()
         Next
 
     End Sub

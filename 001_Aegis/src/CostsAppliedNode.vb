@@ -49,9 +49,9 @@ Public Class CostsAppliedNode
 
     Public Overrides ReadOnly Property Status As ProjectTree.NodeClass.AbstractProjectTreeNode.StatusTypes
         Get
-            ' Only two states are reported: Disabled while the analyzer is off, otherwise Empty.
-            If Not EnableAnalyzer Then Return ProjectTree.NodeClass.AbstractProjectTreeNode.StatusTypes.Disabled
-            Return ProjectTree.NodeClass.AbstractProjectTreeNode.StatusTypes.Empty
+            ' Only two states are reported: AnalyzerLocked while the analyzer is off, otherwise NoStatus.
+            If Not EnableAnalyzer Then Return ProjectTree.NodeClass.AbstractProjectTreeNode.StatusTypes.AnalyzerLocked
+            Return ProjectTree.NodeClass.AbstractProjectTreeNode.StatusTypes.NoStatus
         End Get
     End Property
 End Class

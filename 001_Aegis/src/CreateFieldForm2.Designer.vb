@@ -41,12 +41,12 @@ Partial Class CreateFieldForm2
         Me.liuRadioButton = New DevComponents.DotNetBar.Controls.CheckBoxX()
         Me.holmbergRadioButton = New DevComponents.DotNetBar.Controls.CheckBoxX()
         Me.kleinRadioButton = New DevComponents.DotNetBar.Controls.CheckBoxX()
-        Me.b2NumericTextBox = New CalteNor.Common.Components.NumericTextBox(Me.components)
-        Me.c1NumericTextBox = New CalteNor.Common.Components.NumericTextBox(Me.components)
-        Me.c2NumericTextBox = New CalteNor.Common.Components.NumericTextBox(Me.components)
-        Me.b1NumericTextBox = New CalteNor.Common.Components.NumericTextBox(Me.components)
-        Me.a1NumericTextBox = New CalteNor.Common.Components.NumericTextBox(Me.components)
-        Me.a2NumericTextBox = New CalteNor.Common.Components.NumericTextBox(Me.components)
+        Me.b2NumericTextBox = New CalteNor.Common.BindingComponents.NumericTextBox(Me.components)
+        Me.c1NumericTextBox = New CalteNor.Common.BindingComponents.NumericTextBox(Me.components)
+        Me.c2NumericTextBox = New CalteNor.Common.BindingComponents.NumericTextBox(Me.components)
+        Me.b1NumericTextBox = New CalteNor.Common.BindingComponents.NumericTextBox(Me.components)
+        Me.a1NumericTextBox = New CalteNor.Common.BindingComponents.NumericTextBox(Me.components)
+        Me.a2NumericTextBox = New CalteNor.Common.BindingComponents.NumericTextBox(Me.components)
         Me.GroupPanel2 = New DevComponents.DotNetBar.Controls.GroupPanel()
         Me.LabelX2 = New DevComponents.DotNetBar.LabelX()
         Me.LabelX1 = New DevComponents.DotNetBar.LabelX()
@@ -262,50 +262,44 @@ Partial Class CreateFieldForm2
         'b2NumericTextBox
         '
         resources.ApplyResources(Me.b2NumericTextBox, "b2NumericTextBox")
-        Me.b2NumericTextBox.DecimalPlaces = 1.0E-05R
-        Me.b2NumericTextBox.DoubleValue = 0R
+        Me.b2NumericTextBox.Value = 0R
         Me.b2NumericTextBox.Name = "b2NumericTextBox"
-        Me.b2NumericTextBox.RoundingOptions = UUBase.Common.Math.Rounding.RoundingOptions.BestGuess
+        Me.b2NumericTextBox.RoundingProvider = New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.BestGuess, 1.0E-05R)
         '
         'c1NumericTextBox
         '
         resources.ApplyResources(Me.c1NumericTextBox, "c1NumericTextBox")
-        Me.c1NumericTextBox.DecimalPlaces = 1.0E-05R
-        Me.c1NumericTextBox.DoubleValue = 0R
+        Me.c1NumericTextBox.Value = 0R
         Me.c1NumericTextBox.Name = "c1NumericTextBox"
-        Me.c1NumericTextBox.RoundingOptions = UUBase.Common.Math.Rounding.RoundingOptions.BestGuess
+        Me.c1NumericTextBox.RoundingProvider = New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.BestGuess, 1.0E-05R)
         '
         'c2NumericTextBox
         '
         resources.ApplyResources(Me.c2NumericTextBox, "c2NumericTextBox")
-        Me.c2NumericTextBox.DecimalPlaces = 1.0E-05R
-        Me.c2NumericTextBox.DoubleValue = 0R
+        Me.c2NumericTextBox.Value = 0R
         Me.c2NumericTextBox.Name = "c2NumericTextBox"
-        Me.c2NumericTextBox.RoundingOptions = UUBase.Common.Math.Rounding.RoundingOptions.BestGuess
+        Me.c2NumericTextBox.RoundingProvider = New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.BestGuess, 1.0E-05R)
         '
         'b1NumericTextBox
         '
         resources.ApplyResources(Me.b1NumericTextBox, "b1NumericTextBox")
-        Me.b1NumericTextBox.DecimalPlaces = 1.0E-05R
-        Me.b1NumericTextBox.DoubleValue = 0R
+        Me.b1NumericTextBox.Value = 0R
         Me.b1NumericTextBox.Name = "b1NumericTextBox"
-        Me.b1NumericTextBox.RoundingOptions = UUBase.Common.Math.Rounding.RoundingOptions.BestGuess
+        Me.b1NumericTextBox.RoundingProvider = New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.BestGuess, 1.0E-05R)
         '
         'a1NumericTextBox
         '
         resources.ApplyResources(Me.a1NumericTextBox, "a1NumericTextBox")
-        Me.a1NumericTextBox.DecimalPlaces = 1.0E-05R
-        Me.a1NumericTextBox.DoubleValue = 0R
+        Me.a1NumericTextBox.Value = 0R
         Me.a1NumericTextBox.Name = "a1NumericTextBox"
-        Me.a1NumericTextBox.RoundingOptions = UUBase.Common.Math.Rounding.RoundingOptions.BestGuess
+        Me.a1NumericTextBox.RoundingProvider = New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.BestGuess, 1.0E-05R)
         '
         'a2NumericTextBox
         '
         resources.ApplyResources(Me.a2NumericTextBox, "a2NumericTextBox")
-        Me.a2NumericTextBox.DecimalPlaces = 1.0E-05R
-        Me.a2NumericTextBox.DoubleValue = 0R
+        Me.a2NumericTextBox.Value = 0R
         Me.a2NumericTextBox.Name = "a2NumericTextBox"
-        Me.a2NumericTextBox.RoundingOptions = UUBase.Common.Math.Rounding.RoundingOptions.BestGuess
+        Me.a2NumericTextBox.RoundingProvider = New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.BestGuess, 1.0E-05R)
         '
         'GroupPanel2
         '
@@ -524,12 +518,12 @@ Partial Class CreateFieldForm2
     Friend WithEvents marginUnitNumericDisplayTextbox As CalteNor.Common.BindingComponents.UnitNumericDisplayTextbox
     Friend WithEvents HeatMapScale1 As CalteNor.HeatMapScale
     Friend WithEvents whiteUnitNumericDisplayTextbox As CalteNor.Common.BindingComponents.UnitNumericDisplayTextbox
-    Friend WithEvents a1NumericTextBox As CalteNor.Common.Components.NumericTextBox
-    Friend WithEvents c2NumericTextBox As CalteNor.Common.Components.NumericTextBox
-    Friend WithEvents b2NumericTextBox As CalteNor.Common.Components.NumericTextBox
-    Friend WithEvents a2NumericTextBox As CalteNor.Common.Components.NumericTextBox
-    Friend WithEvents c1NumericTextBox As CalteNor.Common.Components.NumericTextBox
-    Friend WithEvents b1NumericTextBox As CalteNor.Common.Components.NumericTextBox
+    Friend WithEvents a1NumericTextBox As CalteNor.Common.BindingComponents.NumericTextBox
+    Friend WithEvents c2NumericTextBox As CalteNor.Common.BindingComponents.NumericTextBox
+    Friend WithEvents b2NumericTextBox As CalteNor.Common.BindingComponents.NumericTextBox
+    Friend WithEvents a2NumericTextBox As CalteNor.Common.BindingComponents.NumericTextBox
+    Friend WithEvents c1NumericTextBox As CalteNor.Common.BindingComponents.NumericTextBox
+    Friend WithEvents b1NumericTextBox As CalteNor.Common.BindingComponents.NumericTextBox
     Friend WithEvents PanelEx1 As DevComponents.DotNetBar.PanelEx
     Friend WithEvents abortButton As DevComponents.DotNetBar.ButtonX
     Friend WithEvents okButton As DevComponents.DotNetBar.ButtonX

@@ -206,7 +206,7 @@ Public Class CreateFieldForm2
             If _liu_A1 = value Then Return
 
             _liu_A1 = value
-            Me.a1NumericTextBox.DoubleValue = _liu_A1
+            Me.a1NumericTextBox.Value = _liu_A1
         End Set
         Get
             Return _liu_A1
@@ -220,7 +220,7 @@ Public Class CreateFieldForm2
             If _liu_A2 = value Then Return
 
             _liu_A2 = value
-            Me.a2NumericTextBox.DoubleValue = _liu_A2
+            Me.a2NumericTextBox.Value = _liu_A2
         End Set
         Get
             Return _liu_A2
@@ -234,7 +234,7 @@ Public Class CreateFieldForm2
             If _liu_B1 = value Then Return
 
             _liu_B1 = value
-            Me.b1NumericTextBox.DoubleValue = _liu_B1
+            Me.b1NumericTextBox.Value = _liu_B1
         End Set
         Get
             Return _liu_B1
@@ -248,7 +248,7 @@ Public Class CreateFieldForm2
             If _liu_B2 = value Then Return
 
             _liu_B2 = value
-            Me.b2NumericTextBox.DoubleValue = _liu_B2
+            Me.b2NumericTextBox.Value = _liu_B2
         End Set
         Get
             Return _liu_B2
@@ -262,7 +262,7 @@ Public Class CreateFieldForm2
             If _liu_C1 = value Then Return
 
             _liu_C1 = value
-            Me.c1NumericTextBox.DoubleValue = _liu_C1
+            Me.c1NumericTextBox.Value = _liu_C1
         End Set
         Get
             Return _liu_C1
@@ -276,7 +276,7 @@ Public Class CreateFieldForm2
             If _liu_C2 = value Then Return
 
             _liu_C2 = value
-            Me.c2NumericTextBox.DoubleValue = _liu_C2
+            Me.c2NumericTextBox.Value = _liu_C2
         End Set
         Get
             Return _liu_C2
@@ -438,28 +438,28 @@ Public Class CreateFieldForm2
 
 
     Private Sub a1NumericTextBox_Validated(sender As Object, e As EventArgs) Handles a1NumericTextBox.Validated
-        Me.A1 = Me.a1NumericTextBox.DoubleValue
+        Me.A1 = Me.a1NumericTextBox.Value
     End Sub
 
     Private Sub a2NumericTextBox_Validated(sender As Object, e As EventArgs) Handles a2NumericTextBox.Validated
-        Me.A2 = Me.a2NumericTextBox.DoubleValue
+        Me.A2 = Me.a2NumericTextBox.Value
     End Sub
 
     Private Sub b1NumericTextBox_Validated(sender As Object, e As EventArgs) Handles b1NumericTextBox.Validated
-        Me.B1 = Me.b1NumericTextBox.DoubleValue
+        Me.B1 = Me.b1NumericTextBox.Value
     End Sub
 
     Private Sub b2NumericTextBox_Validated(sender As Object, e As EventArgs) Handles b2NumericTextBox.Validated
-        Me.B2 = Me.b2NumericTextBox.DoubleValue
+        Me.B2 = Me.b2NumericTextBox.Value
     End Sub
 
     Private Sub c1NumericTextBox_Validated(sender As Object, e As EventArgs) Handles c1NumericTextBox.Validated
-        Me.C1 = Me.c1NumericTextBox.DoubleValue
+        Me.C1 = Me.c1NumericTextBox.Value
     End Sub
 
 
     Private Sub c2NumericTextBox_Validated(sender As Object, e As EventArgs) Handles c2NumericTextBox.Validated
-        Me.C2 = Me.c2NumericTextBox.DoubleValue
+        Me.C2 = Me.c2NumericTextBox.Value
     End Sub
 
     Private Sub warningLabel_LinkClicked(sender As Object, e As DevComponents.DotNetBar.MarkupLinkClickEventArgs) Handles WarningLabel1.LinkClicked

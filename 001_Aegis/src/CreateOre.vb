@@ -9,6 +9,13 @@ Public Class CreateOre
     Private oreList As List(Of CADMesh)
     Private driftList As List(Of CADLinearPath)
 
+    ''' <summary>Generates an ore body and drifts into the given viewport.</summary>
+    Public Sub New(globalSettings As GlobalSettings, viewport As CADViewportControl)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        Me.Viewport = viewport
+    End Sub
+
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
       Handles Cancel_Button.Click
         DeleteAll()

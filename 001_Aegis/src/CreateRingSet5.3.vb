@@ -228,15 +228,15 @@ Partial Public Class CreateRingSet5
         UpdateCustomHoleType()
 
         'add handlers
-        AddHandler HolesParametersControl.DrillingParameters.PropertyChanged, AddressOf PropertyChangedEventHandler
+        AddHandler HolesParametersControl.DrillingParameters.PropertyChanged, AddressOf Parameters_PropertyChanged
         AddHandler HolesParametersControl.DrillParameterLoaded, AddressOf HolesParametersControlDrillParameterLoaded
-        AddHandler PrimersAndDetonatorsControl.PrimingParameters.PropertyChanged, AddressOf PropertyChangedEventHandler
-        AddHandler ChargesParametersControl.LoadingParameters.PropertyChanged, AddressOf PropertyChangedEventHandler
-        AddHandler AddRingParametersControl.StopeLayoutParameters.PropertyChanged, AddressOf PropertyChangedEventHandler
+        AddHandler PrimersAndDetonatorsControl.PrimingParameters.PropertyChanged, AddressOf Parameters_PropertyChanged
+        AddHandler ChargesParametersControl.LoadingParameters.PropertyChanged, AddressOf Parameters_PropertyChanged
+        AddHandler AddRingParametersControl.StopeLayoutParameters.PropertyChanged, AddressOf Parameters_PropertyChanged
 
         ' This first generation runs after the handlers are attached, so later parameter edits
         ' trigger regeneration too.
-        RegenerateRings()
+        regenerateRingSet()
 
         ' Application.Idle is a static event, so this handler must be removed on closing.
         ' Otherwise the form stays referenced and AppIdle keeps running after close.
@@ -273,7 +273,7 @@ Partial Public Class CreateRingSet5
                 ' The single-angle textbox mirrors the start angle.
                 RingSetParametersControl.DrillDirectionAngleTextbox.Value = _DrillDirectionStartAngle
 
-                RegenerateRings()
+                regenerateRingSet()
             End If
         End Set
     End Property
@@ -287,7 +287,7 @@ Partial Public Class CreateRingSet5
                 _DrillDirectionEndAngle = value
 
                 RingSetParametersControl.DrillDirectionEndAngleTextBox.Value = _DrillDirectionEndAngle
-                RegenerateRings()
+                regenerateRingSet()
             End If
 
         End Set
@@ -301,10 +301,18 @@ Partial Public Class CreateRingSet5
             End If
         End Using
     End Sub
+    ''' <summary>
+    ''' A change of the drilling, loading, priming or layout parameters marks the ring set for
+    ''' regeneration; AppIdle regenerates it once the edits settle.
+    ''' </summary>
+    Private Sub Parameters_PropertyChanged(sender As Object, e As PropertyChangedEventArgs)
+        _updateRingSet = True
+    End Sub
+
     Public Sub ForceRegenerateRings()
         ' This sets the flag that AppIdle checks, in addition to regenerating immediately.
         _updateRingSet = True
-        RegenerateRings()
+        regenerateRingSet()
 
     End Sub
 
@@ -395,11 +403,11 @@ Partial Public Class CreateRingSet5
         ' This mirrors the AddHandler calls at the end of IntializeForm.
         RemoveHandler System.Windows.Forms.Application.Idle, AddressOf AppIdle
 
-        RemoveHandler HolesParametersControl.DrillingParameters.PropertyChanged, AddressOf PropertyChangedEventHandler
+        RemoveHandler HolesParametersControl.DrillingParameters.PropertyChanged, AddressOf Parameters_PropertyChanged
         RemoveHandler HolesParametersControl.DrillParameterLoaded, AddressOf HolesParametersControlDrillParameterLoaded
-        RemoveHandler PrimersAndDetonatorsControl.PrimingParameters.PropertyChanged, AddressOf PropertyChangedEventHandler
-        RemoveHandler ChargesParametersControl.LoadingParameters.PropertyChanged, AddressOf PropertyChangedEventHandler
-        RemoveHandler AddRingParametersControl.StopeLayoutParameters.PropertyChanged, AddressOf PropertyChangedEventHandler
+        RemoveHandler PrimersAndDetonatorsControl.PrimingParameters.PropertyChanged, AddressOf Parameters_PropertyChanged
+        RemoveHandler ChargesParametersControl.LoadingParameters.PropertyChanged, AddressOf Parameters_PropertyChanged
+        RemoveHandler AddRingParametersControl.StopeLayoutParameters.PropertyChanged, AddressOf Parameters_PropertyChanged
 
     End Sub
 
@@ -407,7 +415,7 @@ Partial Public Class CreateRingSet5
 
         If _updateRingSet Then
             _updateRingSet = False
-            RegenerateRings()
+            regenerateRingSet()
         End If
     End Sub
 

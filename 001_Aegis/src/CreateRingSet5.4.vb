@@ -314,7 +314,7 @@ Partial Public Class CreateRingSet5
     Private Sub stopeLimitCombobox_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
 
         Me._stopeLayoutOutline = CType(CType(Me.RingSetParametersControl.stopeLimitCombobox.SelectedItem, DevComponents.DotNetBar.LabelItem).Tag, AegisMesh)
-        Me.ReGenerateRingPreview()
+        Me.regenerateRingSet()
 
     End Sub
 
@@ -337,7 +337,7 @@ Partial Public Class CreateRingSet5
             Me.EnableDrillDirectionText()
             Me._parameterChanged = True
 
-            Me.ReGenerateRingPreview()
+            Me.regenerateRingSet()
         End If
 
     End Sub
@@ -356,7 +356,7 @@ Partial Public Class CreateRingSet5
         Me.WriteDrillDirectionAngleValues()
 
         Me._parameterChanged = True
-        Me.ReGenerateRingPreview()
+        Me.regenerateRingSet()
 
     End Sub
 
@@ -379,7 +379,7 @@ Partial Public Class CreateRingSet5
         ' target does not rebuild it here.
         If Me._currentTargetLine IsNot selectedPath AndAlso selectedPath IsNot Nothing Then
             Me._parameterChanged = True
-            Me.ReGenerateRingPreview()
+            Me.regenerateRingSet()
         End If
 
         Me._currentTargetLine = selectedPath
@@ -419,7 +419,7 @@ Partial Public Class CreateRingSet5
             End If
 
             Me.EnableDrillDirectionText()
-            Me.ReGenerateRingPreview()
+            Me.regenerateRingSet()
 
         End If
 

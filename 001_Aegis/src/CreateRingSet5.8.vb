@@ -282,6 +282,21 @@ Partial Public Class CreateRingSet5
         Public Sub New()
         End Sub
 
+        ''' <summary>A named template of the window's parameters (angles in radians), stamped with its author and date.</summary>
+        Public Sub New(loading As UUBase.RingGeneration.LoadingParameters, drilling As UUBase.RingGeneration.DrillingParameters,
+                       stopeLayout As UUBase.RingGeneration.StopeLayoutParameters, priming As UUBase.RingGeneration.PrimingParameters,
+                       drillStartAngle As Double, drillEndAngle As Double, name As String, createdBy As String, dateCreated As Date?)
+            _loadingParameter = If(loading Is Nothing, Nothing, New UUBase.RingGeneration.LoadingParameters.DataSaveClass(loading))
+            _drillingParameter = If(drilling Is Nothing, Nothing, New UUBase.RingGeneration.DrillingParameters.DataSaveClass(drilling))
+            _stopeLayoutParameter = If(stopeLayout Is Nothing, Nothing, New UUBase.RingGeneration.StopeLayoutParameters.DataSaveClass(stopeLayout))
+            _primingParameter = If(priming Is Nothing, Nothing, New UUBase.RingGeneration.PrimingParameters.DataSaveClass(priming))
+            _drillStartAngle = drillStartAngle
+            _drillEndAngle = drillEndAngle
+            _name = name
+            _createdBy = createdBy
+            _dateCreated = dateCreated
+        End Sub
+
         Public Property LoadingParameter As UUBase.RingGeneration.LoadingParameters.DataSaveClass
             Get
                 Return _loadingParameter
@@ -336,10 +351,13 @@ Partial Public Class CreateRingSet5
             End Set
         End Property
 
-        Public ReadOnly Property Name As String
+        Public Property Name As String Implements IRestorableDataTransferObject.Name
             Get
                 Return _name
             End Get
+            Set(value As String)
+                _name = value
+            End Set
         End Property
 
     End Class

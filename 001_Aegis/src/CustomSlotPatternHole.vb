@@ -17,6 +17,16 @@ Public Class CustomSlotPatternHole
     Private _slotPattern As UUBase.Common.Core.SlotPattern
     Private _displayBaseUnits As Boolean
 
+    ''' <summary>The property-grid view of a hole of the slot pattern given.</summary>
+    Public Sub New(hole As UUBase.Common.Core.SlotPatternHole, pattern As UUBase.Common.Core.SlotPattern)
+        _slotPatternHole = hole
+        _slotPattern = pattern
+        _name = hole.ID
+        _loaded = hole.Loaded
+        _radii = If(hole.Radii Is Nothing, New List(Of Double), New List(Of Double)(hole.Radii))
+        _sequence = hole.Sequence
+    End Sub
+
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
     ''' <summary>

@@ -108,6 +108,11 @@ Public Class CustomSlotProperties
     ' Members
     ' *****************************************************************
     Private m_SlotPattern As SlotPattern
+
+    ''' <summary>The property-grid view of the slot pattern given.</summary>
+    Public Sub New(pattern As SlotPattern)
+        m_SlotPattern = pattern
+    End Sub
     Private m_Slot As SlotProperties
     Private m_Rounder As Rounding
     Private m_AreaConverter As AreaConverter

@@ -370,7 +370,7 @@ Public Class CustomVariablesControl
                 Continue For
             End If
 
-            row.SetActive(True)
+            row.SetActive()
             firstRow = False
         Next
     End Sub

@@ -20,6 +20,22 @@ Public Class CustomVariablesGridContextMenu
 
 #End Region
 
+    ''' <summary>
+    ''' The menu of the custom variables grid: new row, delete rows, copy and paste. A read-only
+    ''' grid (isReadOnly True) is offered copy only.
+    ''' </summary>
+    Public Sub New(isReadOnly As Boolean)
+        _NewRowButton = New DevComponents.DotNetBar.ButtonItem(String.Empty, My.Resources.UI_Strings.str_Add_New_Row) With {.Visible = Not isReadOnly}
+        _DeleteRowsButton = New DevComponents.DotNetBar.ButtonItem(String.Empty, My.Resources.UI_Strings.str_Delete_Rows) With {.Visible = Not isReadOnly}
+        _CopyButton = New DevComponents.DotNetBar.ButtonItem(String.Empty, My.Resources.UI_Strings.str_Copy)
+        _PasteCellsButton = New DevComponents.DotNetBar.ButtonItem(String.Empty, My.Resources.UI_Strings.str_Paste) With {.Visible = Not isReadOnly}
+        AddHandler _NewRowButton.Click, AddressOf _NewRowButton_Click
+        AddHandler _DeleteRowsButton.Click, AddressOf _DeleteRowsButton_Click
+        AddHandler _CopyButton.Click, AddressOf _CopyButton_Click
+        AddHandler _PasteCellsButton.Click, AddressOf _PasteButton_Click
+        SubItems.AddRange({_NewRowButton, _DeleteRowsButton, _CopyButton, _PasteCellsButton})
+    End Sub
+
 #Region "Public Properties"
     Public ReadOnly Property NewRowButton() As DevComponents.DotNetBar.ButtonItem
         Get

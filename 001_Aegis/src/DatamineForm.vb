@@ -5,6 +5,13 @@ Public Class DatamineForm
 
     Private m_datamineReader As DatamineFileReader
 
+    ''' <summary>The window that shows what the Datamine file holds.</summary>
+    Public Sub New(globalSettings As GlobalSettings, fileName As String)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        m_datamineReader = New DatamineFileReader(fileName)
+    End Sub
+
     Private Sub okButton_Click(sender As Object, e As EventArgs)
         Dim str As String
         m_datamineReader.Read()

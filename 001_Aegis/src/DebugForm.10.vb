@@ -75,7 +75,7 @@ Partial Public Class DebugForm
                                                                       String.Empty)
 
         If IO.File.Exists(filePath) Then
-            Dim rdr As DatamineRingReader = New DatamineRingReader(filePath)
+            Dim rdr As DatamineRingReader = New DatamineRingReader(filePath, Nothing)
 
             rdr.Read()
 

@@ -218,7 +218,7 @@ Partial Public Class DebugForm
         SelectMeshState.getInstance.SelectionSet.Clear()
         SelectMeshState.getInstance.Message = "Select Mesh"
         SelectMeshState.getInstance.DesiredNumberOfMeshes = 1
-        aqmv.avlo(SelectMeshState.getInstance)
+        aqmv.SetState(SelectMeshState.getInstance)
 
         AddHandler aqmv.StateEnded, AddressOf ShowWireframeProperties
 
@@ -309,7 +309,7 @@ Partial Public Class DebugForm
         SelectMeshState.getInstance.SelectionSet.Clear()
         SelectMeshState.getInstance.Message = My.Resources.UI_Strings.str_Select_Mesh_to_repair_normals
         SelectMeshState.getInstance.DesiredNumberOfMeshes = 1
-        aqmv.avlo(SelectMeshState.getInstance)
+        aqmv.SetState(SelectMeshState.getInstance)
 
         AddHandler aqmv.StateEnded, AddressOf UnweldMesh
 
@@ -353,7 +353,7 @@ Partial Public Class DebugForm
         SelectMeshState.getInstance.Message = My.Resources.UI_Strings.str_Select_Mesh_to_weld
         ' DesiredNumberOfMeshes is not set here, unlike the other pickers. The count left on the
         ' shared SelectMeshState instance by an earlier pick still applies.
-        aqmv.avlo(SelectMeshState.getInstance)
+        aqmv.SetState(SelectMeshState.getInstance)
 
         AddHandler aqmv.StateEnded, AddressOf WeldMesh
 

@@ -78,7 +78,7 @@ Partial Public Class DebugForm
         If stope IsNot Nothing AndAlso
            stope.Rings IsNot Nothing AndAlso
            stope.Rings.Count <> Nothing Then
-            FileName = Common.UserPrompts.OpenFileDialogPrompt(Me, My.Resources.UI_Strings.str_AllFilesWildcardFilter, My.Resources.UI_Strings.str_Export_Tunline_File_Title)
+            FileName = Common.UserPrompts.OpenFileDialogPrompt(Me, My.Resources.UI_Strings.str_Export_Tunline_File_Title, My.Resources.UI_Strings.str_AllFilesWildcardFilter)
             If Not String.IsNullOrEmpty(FileName) Then
                 baseFilename = System.IO.Path.GetFileNameWithoutExtension(FileName)
                 Dim tunline As New IREDES.Core.DRTunLine(stope, baseFilename, 2, 2)

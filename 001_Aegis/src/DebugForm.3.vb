@@ -205,7 +205,7 @@ Partial Public Class DebugForm
             Dim radius = object_pl.Item2(3) / 2
             ' The collar is the first point of the string and the toe is the last. The hole name
             ' uses the string's index in the file.
-            Dim newHole = HoleFactory.NewStraightHole(String.Format(My.Resources.str_Row, i.ToString), object_pl.Item1.points(0), object_pl.Item1.points(object_pl.Item1.points.Count - 1), radius / 1000, False)
+            Dim newHole = UUBase.Common.Core.HoleFactory.NewStraightHole(String.Format(My.Resources.str_Row, i.ToString), object_pl.Item1.points(0), object_pl.Item1.points(object_pl.Item1.points.Count - 1), radius / 1000, False)
 
             Dim chargeTop = newHole.getPointInHole(object_pl.Item2(1))
             Dim chargeBottom = newHole.getPointInHole(object_pl.Item2(2))

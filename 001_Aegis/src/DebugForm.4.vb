@@ -35,7 +35,7 @@ Partial Public Class DebugForm
         SelectMeshState.getInstance().SelectionSet.Clear()
         SelectMeshState.getInstance().Message = "Select two meshes"
         SelectMeshState.getInstance().DesiredNumberOfMeshes = 2
-        sm.setNewState(SelectMeshState.getInstance())
+        sm.SetState(SelectMeshState.getInstance())
         ' The handler is attached after the state is set and removes itself when it runs, so
         ' repeated clicks do not stack handlers.
         AddHandler sm.StateEnded, AddressOf stateEndedHandlerButton7
@@ -94,7 +94,7 @@ Partial Public Class DebugForm
                     Dim point = New Point3(ix * res + offsetX, CDbl(iy * res), iz * res + offsetZ)
                     Dim intensity = 0.0
 
-                    For Each center In centers
+                    For Each center As Point3 In centers
                         Dim distance = point.distanceTo(center)
                         ' Centres 32 units or more away add nothing, and nearer ones add
                         ' 1/distance.

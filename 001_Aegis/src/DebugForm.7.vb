@@ -204,7 +204,7 @@ Partial Public Class DebugForm
 
             'Create backup 
             Dim backupSettings As New BackupSettings(_global) With {.FlatFileRepository = _flatFileservice}
-            backupSettings.CreateSettingsArchiveForBackup(tempPath, destinationPath)
+            backupSettings.CreateZipFileOfSettingFiles(tempPath, destinationPath)
             UUBase.Common.files.Paths.OpenFilePathInExplorer(destinationPath)
             Exit Do
         Loop

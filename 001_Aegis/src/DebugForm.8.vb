@@ -86,7 +86,7 @@ Partial Public Class DebugForm
             myBuilder.AppendLine()
         Next
         Using myFileStream As New IO.FileStream(savePath, IO.FileMode.Create, IO.FileAccess.Write)
-            Using myStreamWriter As New IO.StreamWriter(myFileStream, Text.Encoding.UTF8)
+            Using myStreamWriter As New IO.StreamWriter(myFileStream, System.Text.Encoding.UTF8)
                 ' FileMode.Create truncates the file, so seeking to the end stays at position 0
                 ' and the file holds only this text. Encoding.UTF8 makes the writer emit a byte
                 ' order mark, unlike the XML export.
@@ -201,7 +201,7 @@ Partial Public Class DebugForm
         Next
         'Write the string to file 
         Using myFileStream As New IO.FileStream(SaveFilePath, IO.FileMode.Create, IO.FileAccess.Write)
-            Using myStreamWriter As New IO.StreamWriter(myFileStream, Text.Encoding.UTF8)
+            Using myStreamWriter As New IO.StreamWriter(myFileStream, System.Text.Encoding.UTF8)
                 myStreamWriter.BaseStream.Seek(0, SeekOrigin.End)
                 myStreamWriter.Write(myBuilder.ToString)
                 myStreamWriter.Flush()
@@ -275,6 +275,18 @@ Partial Public Class DebugForm
                                 New XElement(XName.Get(My.Resources.XMLTagSurveyDataDetailPointZ, ""), aRounding.RoundToString(pointtoconvert.z, False, Globalization.CultureInfo.InvariantCulture))
                 )
     End Function
+    Private Shared ReadOnly _surveyNoise As New Random()
+
+    ''' <summary>
+    ''' The point moved by a random amount of up to 0.1 m along each axis: the scatter of a
+    ''' surveyed point that the random survey export writes instead of the designed one.
+    ''' </summary>
+    Private Function aqpy(point As Point3) As Point3
+        Return New Point3(point.x + (_surveyNoise.NextDouble() - 0.5) * 0.2,
+                          point.y + (_surveyNoise.NextDouble() - 0.5) * 0.2,
+                          point.z + (_surveyNoise.NextDouble() - 0.5) * 0.2)
+    End Function
+
     Private Function RandomizedPointToXml(ByVal ringId As Integer, ByVal pointtoconvert As Point3, ByVal aRounding As UUBase.Common.Math.Rounding) As XElement
         Dim pointroudned As Point3
         ' Reuses PointToXml so randomized output has the same layout and rounding as the exact

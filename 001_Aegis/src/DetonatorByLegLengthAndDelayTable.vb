@@ -6,6 +6,16 @@ Imports calmeZo.Aegis.Base
 Public Class DetonatorByLegLengthAndDelayTable
     Inherits GenericSortableTableItem(Of PerDetonatorByLegLengthAndDelayTableHeader.TableField)
 
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
     ' ReSharper disable once ConvertToConstant.Local
     Private _context As IReportItem.ItemContext
     Private _CURRENT_VERSION As Integer
@@ -119,7 +129,7 @@ Public Class DetonatorByLegLengthAndDelayTable
 
             ' With a blast set, only the ring's counts for that blast's index are taken; without
             ' one, all of the ring's counts are taken.
-            Dim detonatorsByLengthAndDelay = If(_blast IsNot Nothing, _ring.GetCountByDetonatorLegLengthAndDelay(_blast.Index), _ring.GetCountByDetonatorLegLengthAndDelay())
+            Dim detonatorsByLengthAndDelay = If(_blast IsNot Nothing, RingEntityCalculations.GetCountByDetonatorLegLengthAndDelay(_ring, _blast.Index), RingEntityCalculations.GetCountByDetonatorLegLengthAndDelay(_ring))
 
             For Each kvp In detonatorsByLengthAndDelay
                 rowData.Add(New Tuple(Of UUBase.Common.Core.Detonator, Double, Double, Integer)(kvp.Key.Item1, kvp.Key.Item2, kvp.Key.Item3, kvp.Value))

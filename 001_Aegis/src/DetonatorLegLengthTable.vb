@@ -10,13 +10,23 @@ Imports calmeZo.Utilities.Serialization.Binary
 Public Class DetonatorLegLengthTable
     Inherits GenericSortableTableItem(Of PerDetonatorByLegLengthTableHeader.TableField)
 
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
 #Region "Properties"
 
     ''' <summary>
     ''' The context which to apply to this item
     ''' </summary>
     ''' <remarks></remarks>
-    Private _context As ItemContext
+    Private _context As IReportItem.ItemContext
     Private _CURRENT_VERSION As Integer
     ''' <summary>
     ''' Columns used in this table
@@ -33,7 +43,7 @@ Public Class DetonatorLegLengthTable
     ''' Gets the context which to apply the item.
     ''' </summary>
     ''' <value>The context.</value>
-    Public Overrides ReadOnly Property Context As ItemContext
+    Public Overrides ReadOnly Property Context As IReportItem.ItemContext
         Get
             Return _context
         End Get
@@ -103,7 +113,7 @@ Public Class DetonatorLegLengthTable
         Dim i = 0
         Dim maxLegLength As Double = 0.0
 
-        If Context = ItemContext.Blast Then
+        If Context = IReportItem.ItemContext.Blast Then
             If _blast Is Nothing Then
                 Return list
             End If
@@ -118,7 +128,7 @@ Public Class DetonatorLegLengthTable
                     maxLegLength = Math.Max(maxLegLength, kvp.Key.Item2)
                 End If
             Next
-        ElseIf Context = ItemContext.RingSet Then
+        ElseIf Context = IReportItem.ItemContext.RingSet Then
             If _ringSet Is Nothing Then
                 Return list
             End If
@@ -130,13 +140,13 @@ Public Class DetonatorLegLengthTable
                     maxLegLength = Math.Max(maxLegLength, kvp.Key.Item2)
                 End If
             Next
-        ElseIf Context = ItemContext.Ring Then
+        ElseIf Context = IReportItem.ItemContext.Ring Then
             If _ring Is Nothing Then
                 Return list
             End If
 
             ' When a blast is also set, only counts for that blast's index are used.
-            Dim countByDetonatorAndLegLength As Dictionary(Of Tuple(Of Detonator, Double), Integer) = If(_blast Is Nothing, _ring.GetCountByDetonatorAndLegLength, _ring.GetCountByDetonatorAndLegLength(_blast.Index))
+            Dim countByDetonatorAndLegLength As Dictionary(Of Tuple(Of Detonator, Double), Integer) = If(_blast Is Nothing, RingEntityCalculations.GetCountByDetonatorAndLegLength(_ring), RingEntityCalculations.GetCountByDetonatorAndLegLength(_ring, _blast.Index))
 
             For Each kvp In countByDetonatorAndLegLength
                 itemList.Add(New Tuple(Of Detonator, Double, Integer)(kvp.Key.Item1, kvp.Key.Item2, kvp.Value))
@@ -145,14 +155,14 @@ Public Class DetonatorLegLengthTable
                     maxLegLength = Math.Max(maxLegLength, kvp.Key.Item2)
                 End If
             Next
-        ElseIf Context = ItemContext.Scenario Then
+        ElseIf Context = IReportItem.ItemContext.Scenario Then
             If _scenario Is Nothing Then
                 Return list
             End If
 
             ' Each ring set adds its own entries without merging, so the same detonator and
             ' leg length in two ring sets gives two rows.
-            For Each ringSet In _scenario.RingSets
+            For Each ringSet As RingSet In _scenario.RingSets
                 For Each kvp In ringSet.CountByDetonatorAndLegLength
                     itemList.Add(New Tuple(Of Detonator, Double, Integer)(kvp.Key.Item1, kvp.Key.Item2, kvp.Value))
                     i += kvp.Value
@@ -168,8 +178,8 @@ Public Class DetonatorLegLengthTable
 
             ' Same as the scenario case, across all scenarios. Duplicate detonator and leg
             ' length pairs stay as separate rows.
-            For Each scenario In _project.Scenarios
-                For Each ringSet In scenario.RingSets
+            For Each scenario As Scenario In _project.Scenarios
+                For Each ringSet As RingSet In scenario.RingSets
                     For Each kvp In ringSet.CountByDetonatorAndLegLength
                         itemList.Add(New Tuple(Of Detonator, Double, Integer)(kvp.Key.Item1, kvp.Key.Item2, kvp.Value))
                         i += kvp.Value
@@ -187,7 +197,7 @@ Public Class DetonatorLegLengthTable
             ' A fresh array per row keeps each row's cell values apart from the previous
             ' row's.
             cellValues = New Object(_headers.Count() - 1) {}
-            For index = 0 To _headers.Count() - 1
+            For index As Integer = 0 To _headers.Count() - 1
                 ' _project.Metric is read for every row, so _project must be set whatever the
                 ' context is.
                 cellValues(index) = CType(_headers(index), PerDetonatorByLegLengthTableHeader).getValue(item.Item1, item.Item2, item.Item3, _project.Metric)
@@ -208,9 +218,9 @@ Public Class DetonatorLegLengthTable
         VersionHelpers.CheckVersion(_CURRENT_VERSION, version, Me.GetType.Name)
         Dim contextIndex As Integer = binaryReader.ReadInt32
         ' Enum.Parse on a numeric string also accepts numbers that are not defined in
-        ' ItemContext, so an unknown stored value loads without error and falls through to the
+        ' IReportItem.ItemContext, so an unknown stored value loads without error and falls through to the
         ' project branch when rows are built.
-        _context = CType([Enum].Parse(GetType(ItemContext), contextIndex.ToString), ItemContext)
+        _context = CType([Enum].Parse(GetType(IReportItem.ItemContext), contextIndex.ToString), IReportItem.ItemContext)
 
         ' Version 1 files stored the detonator ID column with a unit postfix and other
         ' rounding. This resets it to plain values rounded to 1.

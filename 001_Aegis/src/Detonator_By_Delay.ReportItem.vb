@@ -9,6 +9,16 @@ Imports UUBase.Common.DataStructures
 Public Class DetonatorByDelayTable
     Inherits GenericSortableTableItem(Of PerDetonatorByDelayTableHeader.TableField)
 
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
 #Region "Private Variables"
     ''' <summary>
     ''' Selects the source of the counts. It is saved as an Int32 after the version number.

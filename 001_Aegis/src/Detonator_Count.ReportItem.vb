@@ -9,6 +9,16 @@ Imports UUBase.Common.DataStructures
 Public Class DetonatorCountTable
     Inherits GenericSortableTableItem(Of PerDetonatorCountTableHeader.TableField)
 
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
 #Region "Private Variables"
     ''' <summary>
     ''' Selects which of the blast, ring set, ring, scenario or project supplies the counts. It is
@@ -104,9 +114,9 @@ Public Class DetonatorCountTable
         If Context = IReportItem.ItemContext.Blast Then
             ' A missing source object gives an empty table, not an error.
             If _blast Is Nothing Then Return rows
-            GetCountByDetonator(_blast)
+            BlastExtensions.GetCountByDetonator(_blast)
 
-            For Each kvp In GetCountByDetonator(_blast)
+            For Each kvp In BlastExtensions.GetCountByDetonator(_blast)
                 rawData.Add(New Tuple(Of Detonator, Integer)(kvp.Key, kvp.Value))
                 total += kvp.Value
             Next

@@ -3,6 +3,16 @@ Imports UUBase.Common.DataStructures
 Public Class DiameterTableItem
     Inherits CustomTableWithTotalsItem
 
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
     Public Overrides ReadOnly Property Context As IReportItem.ItemContext
         Get
             Return IReportItem.ItemContext.Ring

@@ -155,6 +155,21 @@ Public Class DimensionLinesAppearance
         Public Property TextFont As Font
         Public Property LineThickness As Single
 
+        Public Sub New()
+        End Sub
+
+        ''' <summary>The package of the appearance's settings, what LoadFromDataPackage reads back.</summary>
+        Public Sub New(fs As DimensionLinesAppearance)
+            ShowArrows = fs.ShowArrows
+            EndCapSize = fs.DimensionEndCapSizes
+            DashStyle = CInt(fs.LineDashStyle)
+            Units = CInt(fs.DimensionUnits)
+            TextOffset = fs.DimensionTextOffset
+            LineColor = fs.DimensionColor
+            TextFont = fs.DimensionFont
+            LineThickness = fs.LineThickness
+        End Sub
+
         Public Shared Function GetDataPackage(fs As DimensionLinesAppearance) As DimensionLinesAppearanceDP
             Dim retVal As DimensionLinesAppearanceDP
             ' A Nothing source still yields a package, with every field at its default, so

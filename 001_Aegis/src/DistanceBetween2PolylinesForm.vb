@@ -1,6 +1,15 @@
 Imports UU_CAD
 Imports UUBase.Common.Math.Geometry
 Public Class DistanceBetween2PolylinesForm
+
+    ''' <summary>The shortest distance between two of the project's lines, each picked in one list.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        Init_Polys()
+        Init_Polys2()
+    End Sub
+
     Private Sub Init_Polys()
         If (Me.ComboBoxEx1.Items.Count > 0) Then
             Me.ComboBoxEx1.Items.Clear()

@@ -42,12 +42,12 @@ Public Class EditControlPrimingRulesLocalizedEnumerationUnitConverter
                     ' Both entries share one converter, which supplies each entry's displayed
                     ' name.
                     Dim lengthConverter_ = New UUBase.Common.Math.Units.LengthConverter(UUBase.Common.Math.Units.Length.Unit.centimeter, UUBase.Common.Math.Units.Length.Unit.millimeter)
-                    source.Add(New PrimingRulesUnitConverterEnumerationWrapper(UUBase.Common.Math.Units.Length.Unit.centimeter, lengthConverter_))
-                    source.Add(New PrimingRulesUnitConverterEnumerationWrapper(UUBase.Common.Math.Units.Length.Unit.millimeter, lengthConverter_))
+                    source.Add(New PrimingRulesUnitConverterEnumerationWrapper() With {.DataMember = UUBase.Common.Math.Units.Length.Unit.centimeter, .UnitConverter = lengthConverter_})
+                    source.Add(New PrimingRulesUnitConverterEnumerationWrapper() With {.DataMember = UUBase.Common.Math.Units.Length.Unit.millimeter, .UnitConverter = lengthConverter_})
                 Else
                     Dim percentConverter_ = New UUBase.Common.Math.Units.PercentConverter(UUBase.Common.Math.Units.Percent.Unit.cm_m, UUBase.Common.Math.Units.Percent.Unit.mm_mm)
-                    source.Add(New PrimingRulesUnitConverterEnumerationWrapper(UUBase.Common.Math.Units.Percent.Unit.cm_m, percentConverter_))
-                    source.Add(New PrimingRulesUnitConverterEnumerationWrapper(UUBase.Common.Math.Units.Percent.Unit.mm_mm, percentConverter_))
+                    source.Add(New PrimingRulesUnitConverterEnumerationWrapper() With {.DataMember = UUBase.Common.Math.Units.Percent.Unit.cm_m, .UnitConverter = percentConverter_})
+                    source.Add(New PrimingRulesUnitConverterEnumerationWrapper() With {.DataMember = UUBase.Common.Math.Units.Percent.Unit.mm_mm, .UnitConverter = percentConverter_})
                 End If
                 DataSource = source
             End If

@@ -22,8 +22,8 @@ Public Class ExplosiveComboCellEditorItem
             ' An entry whose facade or explosive is missing shows an empty name, so the list
             ' never fails on an empty entry.
             If ExplosiveFacade?.Explosive Is Nothing Then Return String.Empty
-            Dim statusSuffix = String.Format(Localization.ExpStatusSuffix, Status)
-            Return String.Format(Localization.CombinedExplosiveComboCellEditor_ItemName, ExplosiveFacade.ToString, If(String.IsNullOrEmpty(Status), String.Empty, statusSuffix))
+            Dim statusSuffix = String.Format(My.Resources.UI_Strings.ExpStatusSuffix, Status)
+            Return String.Format(My.Resources.UI_Strings.CombinedExplosiveComboCellEditor_ItemName, ExplosiveFacade.ToString, If(String.IsNullOrEmpty(Status), String.Empty, statusSuffix))
         End Get
     End Property
 
@@ -142,7 +142,7 @@ Public Class ExplosiveComboCellEditor
         ' The cell's explosive is not among the stored ones. It is still offered, marked as
         ' not used, so the current value is kept selectable.
         If m_items.Where(Function(w) w.ExplosiveFacade.Equals(facade)).Any = False Then
-            m_extraItem = New ExplosiveComboCellEditorItem(facade.Explosive) With {.Status = Localization.ExpStatusNotUsed}
+            m_extraItem = New ExplosiveComboCellEditorItem(facade.Explosive) With {.Status = My.Resources.UI_Strings.ExpStatusNotUsed}
             ' A copy is used, so m_items keeps only the stored explosives for later edits.
             Dim items2 = New BindingList(Of ExplosiveComboCellEditorItem)(m_items.ToList)
             items2.Add(m_extraItem)

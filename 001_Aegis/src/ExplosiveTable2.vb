@@ -10,6 +10,18 @@ Imports UUBase.Common.DataStructures
 Partial Public Class ExplosiveTable2
     Inherits CustomTableWithTotalsItem
 
+    ''' <summary>A table whose headers are its columns.</summary>
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The table read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As System.IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
+
     <Editor(GetType(PerExplosiveTableHeader.CollectionEditor), GetType(System.Drawing.Design.UITypeEditor))>
     Public ReadOnly Property Columns As ObservableCollectionWithElementPropertyChanged(Of TableHeader)
         Get
@@ -72,7 +84,7 @@ Partial Public Class ExplosiveTable2
         End Select
         For Each explosiveUse In explosivesWithMass
             Dim ex = explosiveUse.Key
-            Dim thisRow As New TableItemRow
+            Dim thisRow As New TableItemRow(New List(Of Object))
             For columnIndex = 0 To _headers.Count - 1
                 ' Every column must be a PerExplosiveTableHeader, otherwise this cast throws.
                 ' Each cell gets the value of the explosive and its total mass, unformatted,

@@ -95,9 +95,9 @@ Public Class ExportBacksightPointsToDXF
         If BackSight Is Nothing Then
             Return False
         End If
-        Dim toe As New Point3D(hole.Toe, String.Format("{0} Toe", name))
-        Dim collar As New Point3D(hole.Collar, String.Format("{0} Collar", name))
-        Dim backsightPoint = New Point3D(BackSight, String.Format("{0} BackSight", name))
+        Dim toe As New Point3D(hole.Toe.x, hole.Toe.y, hole.Toe.z, String.Format("{0} Toe", name))
+        Dim collar As New Point3D(hole.Collar.x, hole.Collar.y, hole.Collar.z, String.Format("{0} Collar", name))
+        Dim backsightPoint = New Point3D(BackSight.x, BackSight.y, BackSight.z, String.Format("{0} BackSight", name))
         ' Each hole becomes one set of exactly three points, in the order toe, collar,
         ' backsight.
         sets.Add(New Point3D() {toe, collar, backsightPoint}.ToList)

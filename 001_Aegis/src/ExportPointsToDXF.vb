@@ -41,7 +41,7 @@ Public Class ExportPointsToDXF
             If attributes.ContainsKey(ExportPointsBaseClass.LAYER) Then
                 dxf_point = New Point3D(attributes(LAYER))
             Else
-                dxf_point = New Point3D
+                dxf_point = New Point3D(String.Empty)
             End If
             dxf_point.X = source_point.x
             dxf_point.Y = source_point.y

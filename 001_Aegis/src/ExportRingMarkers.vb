@@ -11,6 +11,12 @@ Partial Public MustInherit Class ExportRingMarkersBaseClass
     Protected _rings As List(Of RingEntity)
     Protected _RingMarkers As List(Of RingMarker)
 
+    ''' <summary>The markers of the item's rings.</summary>
+    Protected Sub New(item As IExportable)
+        _rings = item.GetRings()
+        _RingMarkers = _rings.Select(Function(r) New RingMarker(r)).ToList()
+    End Sub
+
 
     Public MustOverride Sub Export(is_metric As Boolean)
 
@@ -45,6 +51,11 @@ Partial Public Class ExportRingMarkersToDM
     ''' The Datamine writer below takes this field as its output path.
     ''' </summary>
     Private _output_file As String
+
+    Public Sub New(item As IExportable, file_name As String)
+        MyBase.New(item)
+        _output_file = file_name
+    End Sub
 
 
     Public Overrides Sub Export(is_metric As Boolean)

@@ -25,6 +25,13 @@ Public Class ExportRingOutlineToCSVFormController
   ' contains the outline display settings
   Private mRingOutlineDisplaySettings As RingOutlineOverlayDisplaySettings
 
+  ''' <summary>The export of the scenario's ring outlines, with fresh outline settings, in the units given.</summary>
+  Public Sub New(scenario As Scenario, units As UUBase.Common.Enumerations.UnitEnumerations.DisplayUnitType)
+    _Scenario = scenario
+    mUnits = units
+    mRingOutlineDisplaySettings = New RingOutlineOverlayDisplaySettings()
+  End Sub
+
   Public Property NumDecimalDigits As Integer
 
 

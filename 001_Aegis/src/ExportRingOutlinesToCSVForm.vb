@@ -26,6 +26,39 @@ Public Class ExportRingOutlinesToCSVForm
     Private param_intersectionPoint As String = "intersectionPoint"
     Private param_filePath As String = "filePath"
 
+    ''' <summary>The outlines of the ring set's rings (all of them checked in the tree).</summary>
+    Public Sub New(globalSettings As GlobalSettings, ringSet As RingSet)
+        Me.New(globalSettings, ringSet.Scenario, ringSet.RingEntities.ToList())
+        SelectRing(ringSet, SelectableRingsStopesTree2.Nodes)
+    End Sub
+
+    ''' <summary>The outline of one ring (checked in the tree).</summary>
+    Public Sub New(globalSettings As GlobalSettings, ring As RingEntity)
+        Me.New(globalSettings, ring.RingSet.Scenario, New List(Of RingEntity) From {ring})
+        SelectRing(ring, SelectableRingsStopesTree2.Nodes)
+    End Sub
+
+    Private Sub New(globalSettings As GlobalSettings, scenario As Scenario, rings As List(Of RingEntity))
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        param_decimalDigits = "decimalDigits"
+        _controller = New ExportRingOutlineToCSVFormController(scenario,
+            If(globalSettings.ActiveProject IsNot Nothing AndAlso Not globalSettings.ActiveProject.Metric,
+               UUBase.Common.Enumerations.UnitEnumerations.DisplayUnitType.Imperial,
+               UUBase.Common.Enumerations.UnitEnumerations.DisplayUnitType.Metric))
+        RestoreSettings()
+        SelectableRingsStopesTree2.UpdateTree(scenario, Nothing)
+        cbo_hole_charge.Initialize(GetType(RingOutlineGenerator.MeasureFrom), Controller.RingOutlineDisplaySettings.MeasureFrom, 0)
+        cbo_offset_mode.Initialize(GetType(RingOutlineGenerator.OffsetMode), Controller.RingOutlineDisplaySettings.LeftRightOffsetMode, 0)
+        cbo_mesh_type.Initialize(GetType(AegisMesh.MeshType), Controller.RingOutlineDisplaySettings.MeshTypeToTrace, 0)
+        cbo_intersection.Initialize(GetType(RingOutlineGenerator.IntersectionPoint), Controller.RingOutlineDisplaySettings.IntersectionLocation, 0)
+        SetupDoubleInputs()
+        BindProperties()
+        UpdateNotificationError()
+        Controller.UpdateSelectedRings(rings)
+        AddHandler Controller.PropertyChanged, AddressOf ExportRingOutlinesToCSVForm_PropertyChanged
+    End Sub
+
     Public Sub SetupDoubleInputs()
         Dim _inputs = {Me.dui_collar_offset, Me.dui_toe_offset, Me.dui_left_offset, Me.dui_right_offset}
         ControlExtensions.Initialize(_inputs, New UUBase.Common.Math.Units.LengthConverter(1), 1, 3, Controller.Metric, 3)

@@ -44,6 +44,14 @@ Imports calmeZo.Modules.UndoRedo
 Public Class ExportScenario
 
     Private m_scenario As Scenario
+
+    ''' <summary>Exports the scenario as a project file; the save dialog opens with the window.</summary>
+    Public Sub New(globalSettings As GlobalSettings, scenario As Scenario)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        m_scenario = scenario
+        AddHandler Me.Load, AddressOf ExportScenario_Load
+    End Sub
     ''' <summary>
     ''' Holds the full file path returned by the save dialog; empty means no target has been chosen.
     ''' </summary>

@@ -30,6 +30,14 @@ Public MustInherit Class ExportStopeDataBaseClass
     ''' <remarks></remarks>
     Protected _delimiter As Char
 
+    ''' <summary>The item's rings, written under the stope name to the file, fields split by the delimiter.</summary>
+    Protected Sub New(item As IExportable, stope_name As String, file_name As String, delimiter As Char)
+        _rings = item.GetRings()
+        StopeName = stope_name
+        _file_name = file_name
+        _delimiter = delimiter
+    End Sub
+
     Public MustOverride Sub Export(ByVal is_metric As Boolean)
     Public Shared Function GetExporter(ByVal item As IExportable, _
                                             ByVal file_name As String, _
@@ -37,7 +45,7 @@ Public MustInherit Class ExportStopeDataBaseClass
         If item Is Nothing Then Return Nothing
         If String.IsNullOrEmpty(file_name) Then
             Return Nothing
-        ElseIf file_name.EndsWith("." & FileExtensions.CSV, StringComparison.InvariantCultureIgnoreCase) Then
+        ElseIf file_name.EndsWith(ProjectConstants.DelimitedFileExtension, StringComparison.InvariantCultureIgnoreCase) Then
             Return New ExportStopeToCSV(item, stope_name, file_name, ";"c, blasts)
         Else
             Return Nothing

@@ -13,6 +13,18 @@ Imports UUBase.Common.DataStructures
 Partial Public Class ExtendedHoleTableItem
     Inherits CustomTableWithTotalsItem
 
+    ''' <summary>A table whose headers are its columns.</summary>
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The table read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As System.IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
+
 
 #Region "PROPERTIES MAPPING"
 

@@ -8,6 +8,18 @@ Imports UUBase.Common.Sorting
 
 Public Class ExtendedRingSetSummaryTableItem
     Inherits CustomTableWithTotalsItem
+
+    ''' <summary>A table whose headers are its columns.</summary>
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The table read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As System.IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
 #Region "Private Fields"
     Private _columnSortOrder As TableSortOptions.RingSortOrderOptions
 

@@ -8,6 +8,11 @@ Public Class GridSnap
 
     Private _delta As Double
 
+    ''' <summary>Snaps to a grid of the spacing given.</summary>
+    Public Sub New(delta As Double)
+        _delta = delta
+    End Sub
+
 #End Region
 
 #Region "Precision"

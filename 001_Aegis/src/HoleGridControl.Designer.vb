@@ -214,7 +214,7 @@ Partial Class HoleGridControl
         Me.SuperGridControl1.Name = "SuperGridControl1"
         Me.SuperGridControl1.PrimaryGrid.NullString = resources.GetString("SuperGridControl1.PrimaryGrid.NullString")
         Me.SuperGridControl1.PrimaryGrid.RowWhitespaceClickBehavior = DevComponents.DotNetBar.SuperGrid.RowWhitespaceClickBehavior.SelectRow
-        Me.SuperGridControl1.Units = CalteNor.AwesomeGridEnumerations.GridUnits.m
+        Me.SuperGridControl1.Units = CalteNor.AwesomeGridEnumerations.GridUnits.Metric
         '
         'HoleGridControl
         '

@@ -478,7 +478,7 @@ Public Class HoleGridControl
 
     Private Sub OnClickCopyCSV(ByVal sender As Object, ByVal e As EventArgs) Handles btn_copy_csv.Click
         ' The separator is ';' instead of a tab. The text goes to the clipboard as plain text.
-        Dim str = SuperGridControl1.PrimaryGrid.CopyCellsToString(True, ";"c)
+        Dim str = CalteNor.DotNetBarExtensions.CopyCellsToString(SuperGridControl1.PrimaryGrid, True, ";"c)
         My.Computer.Clipboard.SetText(str)
     End Sub
 
@@ -487,12 +487,12 @@ Public Class HoleGridControl
     ''' option.
     ''' </summary>
     Private Sub OnClickCopyExcell(ByVal sender As Object, ByVal e As EventArgs) Handles btn_copy.Click, btn_copy_excell.Click
-        Dim str = SuperGridControl1.PrimaryGrid.CopyCellsToString(True, ControlChars.Tab)
+        Dim str = CalteNor.DotNetBarExtensions.CopyCellsToString(SuperGridControl1.PrimaryGrid, True, ControlChars.Tab)
         My.Computer.Clipboard.SetText(str)
     End Sub
 
     Private Sub OnClickCopy(ByVal sender As Object, ByVal e As EventArgs)
-        SuperGridControl1.PrimaryGrid.CopyCellsToClipboard(ControlChars.Tab)
+        CalteNor.DotNetBarExtensions.CopyCellsToClipboard(SuperGridControl1.PrimaryGrid, ControlChars.Tab)
     End Sub
 
     Private Sub DataGridContextMenu_PopupContainerUnloaded(ByVal sender As System.Object, ByVal e As System.EventArgs)

@@ -27,13 +27,13 @@ Partial Public Class HoleGridHoleRow
             If Me.AssociatedHole.IsLocked OrElse AssociatedHole.isInBlast Then
 
                 readOnlyProps.AddRange(New List(Of String) From {
-                    NameOf(Angle),
+                    NameOf(AngleFromHorizontal),
                     NameOf(Tilt),
                     NameOf(CollarOffset),
                     NameOf(ToeOffset),
                     NameOf([Azimuth]),
-                    NameOf(Sequence),
-                    NameOf(TimeSeconds),
+                    "Sequence",
+                    "TimeSeconds",
                     NameOf(PrimerCount),
                     NameOf(ChargeCount),
                     NameOf(ExplosiveWeight),
@@ -59,7 +59,7 @@ Partial Public Class HoleGridHoleRow
         UpdateBreakthrough(AssociatedHole IsNot Nothing AndAlso AssociatedHole.Breakthrough)
         UpdateCollarOffset(If(
                         AssociatedHole Is Nothing,
-                        Double.NaN, CalculateCollarOffsetFromRingPlane(AssociatedHole)))
+                        Double.NaN, AssociatedHole.CalculateCollarOffsetFromRingPlane()))
 
         UpdateComments(If(AssociatedHole Is Nothing, String.Empty, AssociatedHole.Comments))
         ' Grid shows diameter, the hole stores radius: radius 0.051 gives 0.102.
@@ -80,7 +80,7 @@ Partial Public Class HoleGridHoleRow
         UpdateHorizontalPivotOffset(If(AssociatedHole Is Nothing, Double.NaN, AssociatedHole.GetHorizontalPivotOffset(AssociatedRingEntity)))
         UpdateCollarOffset(If(
                         AssociatedHole Is Nothing,
-                        Double.NaN, CalculateCollarOffsetFromRingPlane(AssociatedHole)))
+                        Double.NaN, AssociatedHole.CalculateCollarOffsetFromRingPlane()))
         UpdateToeOffset(If(
                         AssociatedHole Is Nothing,
                         Double.NaN, AssociatedHole.CalculateToeOffsetFromRingPlane()))
@@ -89,7 +89,7 @@ Partial Public Class HoleGridHoleRow
         UpdateChargeCount(If(AssociatedHole Is Nothing, Nothing, AssociatedHole.Charges.Count))
         UpdateExplosiveWeight(If(AssociatedHole Is Nothing, Double.NaN, AssociatedHole.Charges.Cast(Of Charge).CalculateMassOfExplosives()))
 
-        UpdateRodCount(AssociatedHole.GetRodCount(AssociatedRingEntity))
+        UpdateRodCount(If(AssociatedHole Is Nothing OrElse AssociatedRingEntity?.RingSet?.Drill Is Nothing, Double.NaN, AssociatedRingEntity.RingSet.Drill.GetRodCount(AssociatedHole.length)))
 
     End Sub
 
@@ -140,13 +140,13 @@ Partial Public Class HoleGridSlotRow
                 NameOf(Name),
                 NameOf(Rotation),
                 NameOf(HorizontalPivotOffset),
-                NameOf(Angle),
+                NameOf(AngleFromHorizontal),
                 NameOf(Tilt),
                 NameOf(CollarOffset),
                 NameOf(ToeOffset),
                 NameOf([Azimuth]),
-                NameOf(Sequence),
-                NameOf(TimeSeconds),
+                "Sequence",
+                "TimeSeconds",
                 NameOf(PrimerCount),
                 NameOf(ChargeCount),
                 NameOf(ExplosiveWeight),

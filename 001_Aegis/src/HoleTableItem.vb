@@ -1,7 +1,6 @@
 Imports System.ComponentModel
 Imports System.IO
 Imports System.Text.RegularExpressions
-Imports Aegis.IReportItem
 Imports calmeZo.Utilities.Serialization.Binary
 Imports UUBase.Common.Core
 Imports UUBase.Common.DataStructures
@@ -11,6 +10,18 @@ Imports Aegis.My.Resources
 
 Public Class HoleTableItem
 Inherits CustomTableWithTotalsItem
+
+''' <summary>A table whose headers are its columns.</summary>
+Public Sub New()
+    MyBase.New(True)
+End Sub
+
+''' <summary>The table read from the stream (as the report page reads its items).</summary>
+Public Sub New(inputStream As System.IO.Stream)
+    Me.New()
+    ReadFromStream(inputStream)
+End Sub
+
 ''' <summary>
 ''' Delay-type columns always keep RoundTo at 1. Any change to their RoundTo is set back, and all
 ''' other columns return early.
@@ -33,7 +44,7 @@ Get
 End Get
 End Property
 Private _context As IReportItem.ItemContext
-Public Overrides ReadOnly Property Context As ItemContext
+Public Overrides ReadOnly Property Context As IReportItem.ItemContext
 Get
     Return _context
 End Get
@@ -142,7 +153,7 @@ Protected Overrides Function getRows() As String()()
     Next
 
     Select Case _context
-        Case ItemContext.Ring
+        Case IReportItem.ItemContext.Ring
             ' Returns Nothing instead of rows. getError reports the missing ring.
             If _ring Is Nothing Or _project Is Nothing Then
                 getRows = Nothing
@@ -195,7 +206,7 @@ Protected Overrides Function getRows() As String()()
 
         ' Here each ring's holes and slot holes are filtered separately and then sorted together.
         ' Rings with no Ring object are skipped.
-        Case ItemContext.RingSet
+        Case IReportItem.ItemContext.RingSet
             If _ringSet Is Nothing Or _project Is Nothing Then
                 getRows = Nothing
                 Exit Function
@@ -400,9 +411,9 @@ End Function
 End Class
 Protected Overrides Function getError() As String
 ' Ring context also needs the Ring object itself. getRows returns Nothing in the same cases.
-If _context = ItemContext.RingSet AndAlso _ringSet Is Nothing Then
+If _context = IReportItem.ItemContext.RingSet AndAlso _ringSet Is Nothing Then
     getError = UI_Strings.str_No_Ring_Set
-ElseIf _context = ItemContext.Ring AndAlso (_ring Is Nothing OrElse _ring.Ring Is Nothing) Then
+ElseIf _context = IReportItem.ItemContext.Ring AndAlso (_ring Is Nothing OrElse _ring.Ring Is Nothing) Then
     getError = UI_Strings.str_No_Ring
 Else
     getError = Nothing
@@ -414,9 +425,9 @@ End Function
 ''' </summary>
 Public Overrides Sub Measure(g As Graphics)
 Select Case _context
-    Case ItemContext.Diagram 'Do nothing 
+    Case IReportItem.ItemContext.None 'Do nothing 
         Exit Sub
-    Case ItemContext.Ring
+    Case IReportItem.ItemContext.Ring
         If _ring IsNot Nothing Then
             Dim measured_ring_entity = _ring
             Dim list As IEnumerable(Of RingEntity) = Nothing
@@ -436,7 +447,7 @@ Select Case _context
             MyBase.Measure(g)
 
         End If
-    Case ItemContext.RingSet
+    Case IReportItem.ItemContext.RingSet
         If _ringSet IsNot Nothing Then
             Dim measured_ring_set = _ringSet
 
@@ -478,7 +489,7 @@ Dim reader As New BinaryReader(inputStream)
 Dim ver = reader.ReadInt32()
 VersionHelpers.CheckVersion(_CURRENT_VERSION, ver, Me.GetType().Name)
 
-_context = CType(reader.ReadInt32(), ItemContext)
+_context = CType(reader.ReadInt32(), IReportItem.ItemContext)
 
 ' Sort order exists from version 2, and filter and slot flag from version 3. Older files leave
 ' those fields at their current values.

@@ -137,7 +137,7 @@ Partial Public Class LegLengthsChartControl
             .DisplayUnitsInHeader = True,
             .DataPropertyName = "LegLength",
             .DisplayTrailingZeros = True,
-            .DecimalDigits = 2,
+            .DisplayedDigits = 2,
             .MinAllowedValue = 0.0,
             .ShowZeroValue = True
         }

@@ -25,6 +25,10 @@ Partial Public Class LightProjectTree
 	''' </summary>
 	Partial Public Class ProjectNode : Inherits Node
 		Private m_Project As Project
+		Public Sub New(project As Project)
+			m_Project = project
+			Text = project.Header?.Id
+		End Sub
 		ReadOnly Property Project() As Project
 			Get
 				Return m_Project
@@ -36,6 +40,10 @@ Partial Public Class LightProjectTree
 	''' </summary>
 	Partial Public Class ScenarioNode : Inherits Node
 		Private m_Scenario As Scenario
+		Public Sub New(scenario As Scenario)
+			m_Scenario = scenario
+			Text = scenario.ID
+		End Sub
 		ReadOnly Property Scenario() As Scenario
 			Get
 				Return m_Scenario
@@ -47,6 +55,10 @@ Partial Public Class LightProjectTree
 	''' </summary>
 	Partial Public Class StopeNode : Inherits Node
 		Private m_Stope As RingSet
+		Public Sub New(ringSet As RingSet)
+			m_Stope = ringSet
+			Text = ringSet.ID
+		End Sub
 		ReadOnly Property Stope() As RingSet
 			Get
 				Return m_Stope
@@ -61,6 +73,19 @@ Partial Public Class LightProjectTree
 		Private m_dblRound As UUBase.Common.Math.Rounding
 		Private m_blnMetric As Boolean
 		Private m_converter As UUBase.Common.Math.Units.LengthConverter
+
+		''' <summary>The ring's row: its name, then its reference point's x, y and z (cells 2 to 4) in metres or feet.</summary>
+		Public Sub New(ring As RingEntity, metric As Boolean)
+			m_Ring = ring
+			m_blnMetric = metric
+			m_dblRound = UUBase.Common.Math.Rounding.GetRoundingToNearestThousandth()
+			m_converter = New UUBase.Common.Math.Units.LengthConverter()
+			Text = ring.Id
+			For i As Integer = 1 To 4
+				Cells.Add(New Cell())
+			Next
+			Point = ring.ReferencePoint
+		End Sub
 
 		ReadOnly Property Ring() As RingEntity
 			Get

@@ -98,7 +98,7 @@ Partial Public Class Main
                         ' value even if the parameter is ByRef.
                         ShowChildForm(New PlaneProperties(_globalSettings, (planes(0)), My.Resources.UI_Strings.str_Properties, Me.CadViewport))
                     Case PlaneNode.GROUP_PLANE_COMMAND
-                        Dim selectGroupForm As New SelectItemGroup(planes, _globalSettings.ActiveProject.GetProjectPlanes)
+                        Dim selectGroupForm As New SelectItemGroup(planes, _globalSettings.ActiveProject.CADPlanes.OfType(Of AegisPlane)())
                         selectGroupForm.ShowDialog(Me)
                         For Each aPlane As AegisPlane In planes
                             ' When the form leaves Group as Nothing, no plane is regrouped.
@@ -126,7 +126,7 @@ Partial Public Class Main
                         ' The plane is stored on the shared state instance before the state
                         ' manager switches to that state.
                         ChangePlaneVisualizationState.getInstance().Plane = planes.Item(0)
-                        _stateManager.ChangeState(ChangePlaneVisualizationState.getInstance())
+                        StateManager.ChangeState(ChangePlaneVisualizationState.getInstance())
                     Case PlaneNode.CREATE_RING_COMMAND
                         'Create a ring(s) from Plane(s) of selected surfaces.
                         Dim ringsFromPlanesForm As New CreateRingsFromPlanesForm(planes, _globalSettings.ActiveProject.ActiveScenario.ActiveRingSet)
@@ -380,7 +380,7 @@ Partial Public Class Main
 
                 Select Case e.Action
                     Case MeshGroupNode.EXPORT_COMMAND
-                        ShowChildForm(New ExportMeshes(_globalSettings, _exportSettings, meshes))
+                        ShowChildForm(New ExportMeshes(_globalSettings, CadViewport, meshes))
 
                     Case MeshGroupNode.MESH_PROPERTIES_COMMAND
                         ' One mesh opens the single-mesh form and several open the multi-mesh
@@ -465,7 +465,7 @@ Partial Public Class Main
                 Next
                 Select Case e.Action
                     Case MeshNode.EXPORT_COMMAND
-                        ShowChildForm(New ExportMeshes(_globalSettings, _exportSettings, meshes))
+                        ShowChildForm(New ExportMeshes(_globalSettings, CadViewport, meshes))
                     Case MeshNode.OFFSET_COMMAND
                         ShowChildForm(New TransformForm(_globalSettings, {}, meshes.ToArray()))
                     Case MeshNode.MESH_PROPERTIES_COMMAND
@@ -498,9 +498,9 @@ Partial Public Class Main
 
                 Select Case e.Action
                     Case ScalarFieldEntityNode.BEST_FIT_COMMAND
-                        ShowChildForm(New BestFitForm2(_globalSettings, aBlast, CadViewport, _stateManager))
+                        ShowChildForm(New BestFitForm2(_globalSettings, aBlast, CadViewport, StateManager))
                     Case ScalarFieldEntityNode.SPECIFIC_ISOVALUE_COMMAND
-                        ShowChildForm(New MeshFieldForm2(_globalSettings, aBlast, CadViewport, _stateManager))
+                        ShowChildForm(New MeshFieldForm2(_globalSettings, aBlast, CadViewport, StateManager))
                 End Select
 
 
@@ -703,7 +703,7 @@ Partial Public Class Main
                             p.GroupName = String.Empty
                         Next
                     Case PlaneGroupNode.GROUP_COMMAND
-                        Dim groupForm As New SelectItemGroup(planes, _globalSettings.ActiveProject.GetProjectPlanes)
+                        Dim groupForm As New SelectItemGroup(planes, _globalSettings.ActiveProject.CADPlanes.OfType(Of AegisPlane)())
                         groupForm.ShowDialog(Me)
                         For Each pln In planes
                             If groupForm.Group IsNot Nothing Then
@@ -722,7 +722,7 @@ Partial Public Class Main
                         ' The default name offered is derived from the blast Id and checked
                         ' against the names of every loaded mesh. The user can still change it in
                         ' the input box.
-                        Dim loadedMSHNames = _globalSettings.ActiveProject.GetAllMeshes.Select(Function(m) m.Name).ToList()
+                        Dim loadedMSHNames = _globalSettings.ActiveProject.GetAllMeshes.Select(Function(m) m.Id).ToList()
                         Dim newName As String = newMSHname.GetUniqueName(loadedMSHNames, True, 1, False)
                         Dim meshName As String = DialogFactory.InputBox(My.Resources.UI_Strings.str_Name_, My.Resources.UI_Strings.str_NameWireframe, newName, False)
                         ' A Nothing result from the input box means nothing was entered, and no
@@ -733,7 +733,7 @@ Partial Public Class Main
                         _globalSettings.ActiveProject.CADMeshes.Add(New AegisMesh(breakMesh, meshName, AegisMesh.MeshType.Unspecified))
 
                     Case BreakMeshNode.EXPORT_COMMAND
-                        ShowChildForm(New ExportMeshes(_globalSettings, _exportSettings, New AegisMesh() {breakMesh}))
+                        ShowChildForm(New ExportMeshes(_globalSettings, CadViewport, New AegisMesh() {breakMesh}))
                     Case BreakMeshNode.PROPERTIES_COMMAND
                         ShowChildForm(New WireframeProperties7(_globalSettings, breakMesh, My.Resources.UI_Strings.str_Wireframe_Properties))
 
@@ -755,7 +755,7 @@ Partial Public Class Main
                             ' meshes of any other type are kept. Extruded meshes and break meshes
                             ' added to the drawing are created as Unspecified, so they are cleared
                             ' here too.
-                            Dim items = _globalSettings.ActiveProject.CADMeshes.Where(Function(m) TypeOf m Is AegisMesh AndAlso DirectCast(m, AegisMesh).MeshTypeDetail = AegisMesh.MeshType.Unspecified).ToList()
+                            Dim items = _globalSettings.ActiveProject.CADMeshes.Where(Function(m) TypeOf m Is AegisMesh AndAlso DirectCast(m, AegisMesh).Type = AegisMesh.MeshType.Unspecified).ToList()
                             For Each item In items
                                 _globalSettings.ActiveProject.CADMeshes.Remove(item)
                             Next
@@ -935,7 +935,7 @@ Partial Public Class Main
         ' ********************************************************************************************
         ' Multi-select locking mechanism
         '
-        If e.Nodes.Where(Function(node) TypeOf node Is ProjectTree.NodeClass.AegisProjectTreeNode(Of RingEntity)).Count() = e.Nodes.Count() Then
+        If e.Nodes.Where(Function(node) TypeOf node Is RingNode).Count() = e.Nodes.Count() Then
             ' This loop runs only when every selected node is a ring entity node. The RingNode
             ' case above locks or unlocks only the first ring. This loop applies the same state to
             ' every selected RingNode, the first one included.

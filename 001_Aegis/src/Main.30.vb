@@ -24,14 +24,14 @@ Partial Public Class Main
 	''' completed switch leaves them disabled.
 	''' </summary>
 	Private Async Function Btn_read_only_ClickAsync(Optional force As Boolean = False) As Task
-		Logger.Debug(_AegisStrings.MainForm.ReadOnlyModeRequested)
+		Logger.Debug(My.Resources.MainForm.ReadOnlyModeRequested)
 		btn_read_only.Enabled = False
 		btn_automatically_on_startup.Enabled = False
 		' Saving without asking happens only when a theme exists, auto-save is on and the project
 		' has a location; otherwise the user is asked.
 		If myU?.Theme IsNot Nothing AndAlso myU.Theme.AutomaticProjectSave AndAlso Not String.IsNullOrEmpty(myU.ActiveProject.Header.Location) Then
 			If myU.Theme.AutomaticProjectSave Then
-				Logger.Debug(_AegisStrings.MainForm.ReadOnlyModeChecksFirstIsAutomaticProjectSaveIsOn)
+				Logger.Debug(My.Resources.MainForm.ReadOnlyModeChecksFirstIsAutomaticProjectSaveIsOn)
 				Dim SaveResult = Me.SaveAs(False)
 				' A Cancel or none result from SaveProject stops the switch and re-enables both
 				' buttons, so the mode never changes after a failed or cancelled save.
@@ -42,10 +42,10 @@ Partial Public Class Main
 				End If
 			End If
 		Else
-			Logger.Debug(_AegisStrings.MainForm.ReadOnlyModeCheckIfUserWantsToSaveFirst)
+			Logger.Debug(My.Resources.MainForm.ReadOnlyModeCheckIfUserWantsToSaveFirst)
 			Dim res As DialogResult = Me.HandlePendingChanges(My.Resources.UI_Strings.str_ReadOnlyModeSaveChanges, My.Resources.UI_Strings.str_ThereAreUnsavedChangesInYourProjectWouldYouLikeToSaveBeforeEnteringReadOnlyMode)
 			If res = Windows.Forms.DialogResult.Yes Then
-				Logger.Debug(_AegisStrings.MainForm.ReadOnlyModeSaveAtUserRequest)
+				Logger.Debug(My.Resources.MainForm.ReadOnlyModeSaveAtUserRequest)
 				Dim SaveResult = Me.SaveAs(False)
 				If SaveResult = ButtonPressed.Cancel OrElse SaveResult = ButtonPressed.none Then
 					btn_read_only.Enabled = True
@@ -53,12 +53,12 @@ Partial Public Class Main
 					Exit Function
 				End If
 			ElseIf res = Windows.Forms.DialogResult.Cancel Then
-				Logger.Debug(_AegisStrings.MainForm.ReadOnlyModeUserCancelled)
+				Logger.Debug(My.Resources.MainForm.ReadOnlyModeUserCancelled)
 				btn_read_only.Enabled = True
 				btn_automatically_on_startup.Enabled = True
 				Exit Function
 			Else
-				Logger.Debug(_AegisStrings.MainForm.ReadOnlyModeUserDeclinedToSave)
+				Logger.Debug(My.Resources.MainForm.ReadOnlyModeUserDeclinedToSave)
 				'nothing
 			End If
 		End If
@@ -69,20 +69,20 @@ Partial Public Class Main
 				myU.LicenseSettings.ReadOnlyModeOnStartup = True
 			End If
 		End If
-		Logger.Debug(_AegisStrings.MainForm.ReadOnlyModeCheckIfNeedsToClose)
+		Logger.Debug(My.Resources.MainForm.ReadOnlyModeCheckIfNeedsToClose)
 		' An ElectronFree licence closes the project and reloads the project list; every other
 		' licence type checks the licence in instead.
 		If Licensing.Managers.AegisLicenseManager.LicenseType = UUBase.Common.files.LicenseFileType.LicenseType.ElectronFree Then
-			Logger.Debug(_AegisStrings.MainForm.ReadOnlyModeAboutToClose)
+			Logger.Debug(My.Resources.MainForm.ReadOnlyModeAboutToClose)
 			Me.CloseProjectUI()
 			Me.LoadProjects(True)
 		Else
-			Logger.Debug(_AegisStrings.MainForm.ReadOnlyModeProceedsWithCheckIn)
+			Logger.Debug(My.Resources.MainForm.ReadOnlyModeProceedsWithCheckIn)
 			' The flag is set before the await, so it is already true while the check-in runs.
 			_ProjectCheckedOutMainForm = True
 			Await Licensing.Managers.AegisLicenseManager.ClientServerLicenseManager.CheckInAegisLicense(True)
 		End If
-		Logger.Debug(_AegisStrings.MainForm.ReadOnlyModeExitOK)
+		Logger.Debug(My.Resources.MainForm.ReadOnlyModeExitOK)
 
 	End Function
 #End Region
@@ -92,12 +92,12 @@ Partial Public Class Main
 	Private Async Sub MainFormShowEvent(sender As Object, e As EventArgs) Handles MyBase.Shown
 		Dim localWebServerStatus As calmeZo.Licensing.Common.Extensions.WebServerStatus
 		Dim localRegistrationStatus As calmeZo.Licensing.Common.Extensions.RegistrationStatus
-		Logger.Debug(_AegisStrings.MainForm.MainShowEventCalledMainFormAlreadyLoadedAndLicenseChecked)
+		Logger.Debug(My.Resources.MainForm.MainShowEventCalledMainFormAlreadyLoadedAndLicenseChecked)
 		localWebServerStatus = Await calmeZo.Licensing.Client.Services.LicensingService.Client.CheckWebServerStatusAsync()
 		' The registration check starts only after the web server check has finished.
-		localRegistrationStatus = Await calmeZo.Licensing.Client.Services.LicensingService.Client.CheckRegistrationStatusAsync()
-		Logger.Debug(_AegisStrings.MainForm.MainShowEventWebServerStatus, localWebServerStatus)
-		Logger.Debug(_AegisStrings.MainForm.MainShowEventRegistrationStatus, localRegistrationStatus)
+		localRegistrationStatus = Await calmeZo.Licensing.Client.Services.LicensingService.Client.CheckRegistrationAsync()
+		Logger.Debug(My.Resources.MainForm.MainShowEventWebServerStatus, localWebServerStatus)
+		Logger.Debug(My.Resources.MainForm.MainShowEventRegistrationStatus, localRegistrationStatus)
 
 		'invoke back on the main thread:
 		Me.Invoke(

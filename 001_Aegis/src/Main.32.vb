@@ -26,7 +26,7 @@ Partial Public Class Main
         ' Stays disabled on both early exits and is re-enabled only after a lock attempt has run.
         Me.btn_unlock_all.Enabled = False
 
-        bin = Await LicensingService.Client.IsAnalyzerAvailable
+        bin = Await LicensingService.Client.IsAnalyzerAvailableAsync()
         ' False when no licence or settings are loaded, or when they start read-only; both buttons
         ' then stay disabled.
         canEdit = _license?.LicenseSettings IsNot Nothing AndAlso Not _license.LicenseSettings.ReadOnlyModeOnStartup
@@ -48,7 +48,7 @@ Partial Public Class Main
 
             MessageBox.Show(Me, My.Resources.UI_Strings.str_AegisIsNotCurrentlyConnectedToTheServerPleaseMakeSureTheServerIsRunningAndYouAreConnectedBeforeAttemptingToLockAnAnalyzerLicense, My.Resources.UI_Strings.str_Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
             ' Re-query so the buttons show the current holding state instead of staying disabled.
-            bin = Await LicensingService.Client.IsAnalyzerAvailable
+            bin = Await LicensingService.Client.IsAnalyzerAvailableAsync()
             Me.btn_borrow_analyzer.Enabled = Not bin AndAlso canEdit
             Me.btn_return_analyzer.Enabled = bin AndAlso canEdit
             Exit Sub
@@ -57,7 +57,7 @@ Partial Public Class Main
 
         Await AegisLicenseManager.ClientServerLicenseManager.AttemptLockAnalyzerLicense()
         ' The lock outcome is read back from availability, not from the lock call.
-        bin = Await LicensingService.Client.IsAnalyzerAvailable
+        bin = Await LicensingService.Client.IsAnalyzerAvailableAsync()
 
         Me.btn_borrow_analyzer.Enabled = Not bin AndAlso canEdit
         Me.btn_return_analyzer.Enabled = bin AndAlso canEdit

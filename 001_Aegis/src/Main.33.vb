@@ -15,7 +15,7 @@ Partial Public Class Main
     Private Async Sub btn_return_analyzer_Click(sender As Object, e As EventArgs) Handles btn_return_analyzer.Click
         Me.btn_unlock_all.Enabled = False
 
-        Dim GetBorrowedTask = calmeZo.Licensing.Client.Services.LicensingService.Client.IsAnalyzerAvailable
+        Dim GetBorrowedTask = calmeZo.Licensing.Client.Services.LicensingService.Client.IsAnalyzerAvailableAsync()
         Dim IsBorrowed = Await GetBorrowedTask
         ' This is false when there is no user, no licence settings, or read-only mode at start-up.
         ' In that case both borrow and return stay disabled, whatever the server reports.
@@ -32,14 +32,14 @@ Partial Public Class Main
         Me.btn_return_analyzer.Enabled = False
 
         Dim WebServerStatus = Await calmeZo.Licensing.Client.Services.LicensingService.Client.CheckWebServerStatusAsync
-        If WebServerStatus = calmeZo.Licensing.Common.Extensions.WebServerStatus.Disconnected Then
+        If WebServerStatus = calmeZo.Licensing.Common.Extensions.WebServerStatus.Offline Then
             MessageBox.Show(Me,
                             My.Resources.UI_Strings.str_AegisIsNotCurrentlyConnectedToTheServerPleaseMakeSureTheServerIsRunningAndYouAreConnectedBeforeAttemptingToUnlockAnAnalyzerLicense,
                             My.Resources.UI_Strings.str_Error,
                             MessageBoxButtons.OK,
                             MessageBoxIcon.Error)
             ' The server state is read again so the buttons match it after the failed attempt.
-            Dim BorrowedTask = calmeZo.Licensing.Client.Services.LicensingService.Client.IsAnalyzerAvailable
+            Dim BorrowedTask = calmeZo.Licensing.Client.Services.LicensingService.Client.IsAnalyzerAvailableAsync()
             Dim srvAnalyzerBorrowed = Await BorrowedTask
             Me.btn_borrow_analyzer.Enabled = Not srvAnalyzerBorrowed AndAlso isEnabled
             Me.btn_return_analyzer.Enabled = srvAnalyzerBorrowed AndAlso isEnabled
@@ -49,7 +49,7 @@ Partial Public Class Main
         End If
 
         ' The state is read again because the unlock attempt may not have changed it.
-        Dim CheckEnableState = Await calmeZo.Licensing.Client.Services.LicensingService.Client.IsAnalyzerAvailable
+        Dim CheckEnableState = Await calmeZo.Licensing.Client.Services.LicensingService.Client.IsAnalyzerAvailableAsync()
         Me.btn_borrow_analyzer.Enabled = Not CheckEnableState AndAlso isEnabled
         Me.btn_return_analyzer.Enabled = CheckEnableState AndAlso isEnabled
         Me.btn_unlock_all.Enabled = True

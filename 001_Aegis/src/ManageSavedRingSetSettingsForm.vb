@@ -29,6 +29,12 @@ Public Class ManageSavedRingSetSettingsForm
 
         Private _dataTransferObject As IRestorableDataTransferObject
 
+        ''' <summary>The list row of a saved setting, showing its name.</summary>
+        Public Sub New(dataTransferObject As IRestorableDataTransferObject)
+            MyBase.New(dataTransferObject.Name)
+            _dataTransferObject = dataTransferObject
+        End Sub
+
         Public Property State As RestorationState
             Get
                 ' An item with no state image set gives -1, which matches no named value.

@@ -147,14 +147,14 @@ Public Class MergeRingsFormViewModel
     ' if any, in place.
     blasts = GetConflictingBlasts()
     If blasts.Any() Then
-      If CustomMessageBox.ShowCustomButtonAndCancel(parent, My.Resources.UI_Strings.str_CopySourceRings, My.Resources.UI_Strings.str_TheSelectedRingsBelongToOneO, My.Resources.UI_Strings.str_Delete_Blast_s, Function() New CustomActionResult(True, ButtonPressed.Yes), MessageType.Information).Result <> ButtonPressed.Yes Then
+      If CustomMessageBox.ShowCustomButtonAndCancel(parent, My.Resources.UI_Strings.str_CopySourceRings, My.Resources.UI_Strings.str_TheSelectedRingsBelongToOneO, My.Resources.UI_Strings.str_Delete_Blast_s, Function() New CustomActionResult(True, ButtonPressed.Yes), MessageType.Info).Result <> ButtonPressed.Yes Then
         Return
       End If
     End If
 
     reports = GetConflictingReports()
     If reports.Any() Then
-      If CustomMessageBox.ShowCustomButtonAndCancel(parent, My.Resources.UI_Strings.str_MergeRings, My.Resources.UI_Strings.str_MergingRingsWillInvalidateReportsAppliedToTheRingSet, My.Resources.UI_Strings.str_DeleteReportS, Function() New CustomActionResult(True, ButtonPressed.Yes), MessageType.Information).Result <> ButtonPressed.Yes Then
+      If CustomMessageBox.ShowCustomButtonAndCancel(parent, My.Resources.UI_Strings.str_MergeRings, My.Resources.UI_Strings.str_MergingRingsWillInvalidateReportsAppliedToTheRingSet, My.Resources.UI_Strings.str_DeleteReportS, Function() New CustomActionResult(True, ButtonPressed.Yes), MessageType.Info).Result <> ButtonPressed.Yes Then
         Return
       End If
     End If

@@ -22,9 +22,12 @@ Public Class MeshProjectFieldForm
 
 #Region "Constructor"
 
-    Public Sub New(ByVal dataset As _Dataset)
-        MyBase.New()
+    ''' <summary>The iso-surface of the project's field, previewed in the viewport.</summary>
+    Public Sub New(ByVal globalSettings As GlobalSettings, ByVal viewport As UU_CAD.CADViewportControl)
+        MyBase.New(globalSettings)
         InitializeComponent()
+        CADViewportControl = viewport
+        synchronizationContext = SynchronizationContext.Current
     End Sub
 #End Region
 
@@ -187,7 +190,7 @@ Public Class MeshProjectFieldForm
 
 #Region "Form Events"
 
-    Private Sub MeshProjectFieldForm_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MeshProjectFieldForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         keepCadmeshOnClose = True
         CADViewportControl.Enabled = True
         RestartBackgroundProcess()
@@ -211,7 +214,7 @@ Public Class MeshProjectFieldForm
         Me.Close()
     End Sub
 
-    Private Sub MeshProjectForm_Closing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub MeshProjectForm_Closing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' force out of the background process
         If cancellationTokenSource IsNot Nothing Then
             cancellationTokenSource.Cancel()

@@ -14,6 +14,23 @@ Public Class MeshResults
       _density = density
       _attributes = attributes
    End Sub
+
+   ''' <summary>
+   ''' The results the block model evaluator gave for the mesh's triangles: the attribute values,
+   ''' the mesh's own volume, its density when the attributes hold one (a "density" attribute,
+   ''' any case; else NaN) and the tonnage they give.
+   ''' </summary>
+   Public Sub New(mesh As AegisMesh, attributes As Dictionary(Of String, Double))
+      Me.New(mesh, mesh.Volume, mesh.Volume * DensityOf(attributes), DensityOf(attributes), attributes)
+   End Sub
+
+   Private Shared Function DensityOf(attributes As Dictionary(Of String, Double)) As Double
+      If attributes Is Nothing Then Return Double.NaN
+      For Each kvp In attributes
+         If String.Equals(kvp.Key, "density", StringComparison.OrdinalIgnoreCase) Then Return kvp.Value
+      Next
+      Return Double.NaN
+   End Function
 #End Region
 #Region "Properties"
    Public Const PI_VOLUME_MESH = "VolumeMesh"

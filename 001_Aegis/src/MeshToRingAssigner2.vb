@@ -351,14 +351,24 @@ Partial Public Class MeshToRingAssigner2
 
 
 #Region " Tree nodes "
+    ''' <summary>A legend swatch: a square of the fill colour with a border.</summary>
+    Private Shared Function LegendBitmap(fill As Color, border As Color, width As Integer, height As Integer) As Bitmap
+        Dim swatch As New Bitmap(width, height)
+        Using g As Graphics = Graphics.FromImage(swatch), brush As New SolidBrush(fill), pen As New Pen(border)
+            g.FillRectangle(brush, 0, 0, width - 1, height - 1)
+            g.DrawRectangle(pen, 0, 0, width - 1, height - 1)
+        End Using
+        Return swatch
+    End Function
+
     Private Class RingNode
         Inherits Node
         Private _ring As RingEntity
         Sub New(ByVal ring As RingEntity, color As Color)
             _ring = ring
-            Me.Image = UU_GRES.GRES.UniversalCad.Legend.Legend.GetLegendBitmap(DevComponents.DotNetBar.eSymbolSet.Mathematical8ClosedFill, color, Color.Black, 16, 16)
-            ' ring must not be Nothing, because LocalName is read here.
-            Me.Text = ring.LocalName
+            Me.Image = LegendBitmap(color, Color.Black, 16, 16)
+            ' ring must not be Nothing, because its Id is read here.
+            Me.Text = ring.Id
         End Sub
         Public ReadOnly Property RingEntity As RingEntity
             Get
@@ -377,9 +387,9 @@ Partial Public Class MeshToRingAssigner2
         Private _mesh As AegisMesh
         Sub New(ByVal mesh As AegisMesh)
             _mesh = mesh
-            ' mesh must not be Nothing, because BaseColor and Name are read here.
-            Me.Image = UU_GRES.GRES.UniversalCad.Legend.Legend.GetLegendBitmap(DevComponents.DotNetBar.eSymbolSet.Mathematical8ClosedFill, mesh.BaseColor, Color.Black, 16, 16)
-            Me.Text = mesh.Name
+            ' mesh must not be Nothing, because its colour and Id are read here.
+            Me.Image = LegendBitmap(mesh.Color, Color.Black, 16, 16)
+            Me.Text = mesh.Id
         End Sub
 
         Public ReadOnly Property Mesh As AegisMesh

@@ -3,6 +3,18 @@ Imports calmeZo.Utilities.Serialization.Binary
 Public Class MuckPileTableItem_DEPRECATED
     Inherits Aegis.CustomTableWithTotalsItem
 
+    ''' <summary>A table whose headers are its columns.</summary>
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The table read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As System.IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
+
 
     Private _maxTonnage As Double
 

@@ -47,6 +47,12 @@ Partial Public Class MultiHoleSelectionControl
         ''' Each grid row carries exactly one hole of the ring.
         ''' </summary>
         Private m_hole As Hole
+
+        ''' <summary>The hole's row, showing its name.</summary>
+        Public Sub New(hole As Hole)
+            MyBase.New(hole.Id)
+            m_hole = hole
+        End Sub
         Public ReadOnly Property Hole As Hole
             Get
                 Return m_hole

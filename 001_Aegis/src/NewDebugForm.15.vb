@@ -294,7 +294,7 @@ Partial Public Class NewDebugForm
             Me,
             text,
             message,
-            MessageType.None,
+            MessageType.Info,
             buttons,
             defaultAction,
             Nothing,

@@ -24,7 +24,7 @@ Partial Public Class NewDebugForm
 
         ' Get a face
         SelectMeshState.getInstance.SelectionSet.Clear()
-        SelectMeshState.getInstance.Message = StringTable.Aegis_ComboboxAction_PreviewModel
+        SelectMeshState.getInstance.Message = My.Resources.Aegis_ComboboxAction_PreviewModel
         sm.enterState(SelectMeshState.getInstance())
 
         AddHandler sm.StateEnded, AddressOf selectMeshToPreview_EndState
@@ -74,7 +74,7 @@ Partial Public Class NewDebugForm
 
         ' Get a face
         SelectMeshState.getInstance.SelectionSet.Clear()
-        SelectMeshState.getInstance.Message = StringTable.Aegis_ComboboxAction_VoxelizeModel
+        SelectMeshState.getInstance.Message = My.Resources.Aegis_ComboboxAction_VoxelizeModel
         SelectMeshState.getInstance.DesiredNumberOfMeshes = 1
         sm.enterState(SelectMeshState.getInstance())
 

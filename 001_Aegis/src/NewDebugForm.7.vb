@@ -42,7 +42,7 @@ Partial Class NewDebugForm
                         Dim xLayer As String = xMesh.Layer
                         If xLayerCounter.ContainsKey(xLayer) Then
                             xLayerCounter(xLayer) += 1
-                            xLayer = String.Format(My.Captions.ProcessStrings.ParameterizedString_2, xLayer, xLayerCounter(xLayer))
+                            xLayer = String.Format(My.Resources.ParameterizedString_2, xLayer, xLayerCounter(xLayer))
                         Else
                             xLayerCounter(xLayer) = 0
 
@@ -63,7 +63,7 @@ Partial Class NewDebugForm
 
                         If xLayerCounter.ContainsKey(xLayer) Then
                             xLayerCounter(xLayer) += 1
-                            xLayer = String.Format(My.Captions.ProcessStrings.ParameterizedString_2, xLayer, xLayerCounter(xLayer))
+                            xLayer = String.Format(My.Resources.ParameterizedString_2, xLayer, xLayerCounter(xLayer))
                         Else
                             xLayerCounter(xLayer) = 0
                         End If
@@ -85,7 +85,7 @@ Partial Class NewDebugForm
 
                         If xLayerCounter.ContainsKey(xLayer) Then
                             xLayerCounter(xLayer) += 1
-                            xLayer = String.Format(My.Captions.ProcessStrings.ParameterizedString_2, xLayer, xLayerCounter(xLayer))
+                            xLayer = String.Format(My.Resources.ParameterizedString_2, xLayer, xLayerCounter(xLayer))
                         Else
                             xLayerCounter(xLayer) = 0
                         End If
@@ -242,7 +242,7 @@ Partial Class NewDebugForm
         ' The first CAD path is the ring set's reference line. The ring origins are intersections
         ' with it, so at least one path must exist.
         If _global.ActiveProject.CADPaths.Count = 0 Then
-            MessageBox.Show(Me, My.Captions.ProcessStrings.Error_No_Paths)
+            MessageBox.Show(Me, My.Resources.Error_No_Paths)
             Exit Sub
         End If
 

@@ -18,6 +18,25 @@ Partial Public Class NewDebugForm
 
 #Region "Load Datamine"
 
+    ''' <summary>The open-file filter of Datamine files.</summary>
+    Private ReadOnly Property datamineFilter As String
+        Get
+            Return ProjectConstants.ConstructExtensionFilter(ProjectConstants.SupportedExtensions.Datamine)
+        End Get
+    End Property
+
+    ''' <summary>Asks for a file to open, under the given title and filter; Nothing when cancelled.</summary>
+    Private Function PromptSourceFile(title As String, filter As String) As String
+        Using dialog As New OpenFileDialog() With {.Title = title, .Filter = filter, .CheckFileExists = True}
+            Return If(dialog.ShowDialog(Me) = DialogResult.OK, dialog.FileName, Nothing)
+        End Using
+    End Function
+
+    ''' <summary>Asks for a Datamine file to open; Nothing when cancelled.</summary>
+    Private Function PromptForDatamineFile() As String
+        Return PromptSourceFile("Select datamine file", datamineFilter)
+    End Function
+
     ''' <summary>
     ''' Reads a ring file into a new scenario that becomes active, with one ring set and one ring
     ''' entity per file ring. Each ring takes the project's drilling, loading and priming
@@ -25,7 +44,7 @@ Partial Public Class NewDebugForm
     ''' </summary>
     Private Sub selectDatamineRing(ByVal sender As Object, ByVal e As EventArgs)
 
-        Me.fire(CType(sender, ButtonItem))
+        qtz(CType(sender, ButtonItem))
 
         panel_preview.Controls.Clear()
         Dim sourcePreviewControl = New BasicDebugOutputControl()
@@ -35,7 +54,7 @@ Partial Public Class NewDebugForm
 
         If Not IO.File.Exists(FilePath) Then Return
 
-        Dim reader = New UU_IO.Datamine.Readers.DatamineRingReader(FilePath)
+        Dim reader = New UU_IO.Datamine.Readers.DatamineRingReader(FilePath, Nothing)
         reader.Read()
 
         ' Both checks return before a scenario is created, so an unreadable or empty file adds
@@ -68,7 +87,7 @@ Partial Public Class NewDebugForm
             'Implementation Note:  generte X on pivot plane using datamine azimuth (clockwise from north), and Y on pivot plane using dip
             'Assumes pivot plane is parallel to ring reference plane (i.e. normal vector is the same)
 
-            Dim pivotPlaneNormal = Vector3.CreateNormalVector(rng.Azimuth * Math.PI / 180 + LocalConstants.PIOVER2, LocalConstants.PIOVER2 - rng.Dip * Math.PI / 180)
+            Dim pivotPlaneNormal = Vector3.CreateNormalVector(rng.Azimuth * Math.PI / 180 + (Math.PI / 2), (Math.PI / 2) - rng.Dip * Math.PI / 180)
 
             ' The plane passes through the ring origin, with a normal taken from azimuth plus a
             ' quarter turn and a quarter turn minus dip, both in radians.
@@ -151,7 +170,7 @@ Partial Public Class NewDebugForm
     ''' </summary>
     Private Sub writeDatamineRing(ByVal sender As Object, ByVal e As EventArgs)
 
-        Me.fire(CType(sender, ButtonItem))
+        qtz(CType(sender, ButtonItem))
 
         panel_preview.Controls.Clear()
         Dim sourcePreviewControl = New BasicDebugOutputControl()
@@ -216,10 +235,10 @@ Partial Public Class NewDebugForm
 
                         ' Reverses the import conversion: subtract the quarter turn, then radians
                         ' to degrees. For example, Azimuth = PI gives (PI - PI/2) * 180 / PI = 90.
-                        .AZIMUTH = (rng.Azimuth - LocalConstants.PIOVER2) * 180 / Math.PI
+                        .AZIMUTH = (rng.Azimuth - (Math.PI / 2)) * 180 / Math.PI
                         ' Dip comes from Dump plus a quarter turn. For example, Dump = -PI/4 gives
                         ' (-PI/4 + PI/2) * 180 / PI = 45.
-                        .DIP = (rng.Dump + LocalConstants.PIOVER2) * 180 / Math.PI
+                        .DIP = (rng.Dump + (Math.PI / 2)) * 180 / Math.PI
 
                         .XORIG = rng.ReferencePoint.x
                         .YORIG = rng.ReferencePoint.y
@@ -270,7 +289,7 @@ Partial Public Class NewDebugForm
 
         Dim sourcePreviewControl As BasicDebugOutputControl
 
-        Me.fire(CType(sender, ButtonItem))
+        qtz(CType(sender, ButtonItem))
 
         panel_preview.Controls.Clear()
         sourcePreviewControl = New BasicDebugOutputControl
@@ -334,8 +353,8 @@ Partial Public Class NewDebugForm
 
                     With row
 
-                        .AZIMUTH = (rng.Azimuth - LocalConstants.PIOVER2) * 180 / Math.PI
-                        .DIP = (rng.Dump + LocalConstants.PIOVER2) * 180 / Math.PI
+                        .AZIMUTH = (rng.Azimuth - (Math.PI / 2)) * 180 / Math.PI
+                        .DIP = (rng.Dump + (Math.PI / 2)) * 180 / Math.PI
 
                         .XORIG = rng.ReferencePoint.x
                         .YORIG = rng.ReferencePoint.y
@@ -443,12 +462,12 @@ Partial Public Class NewDebugForm
 
                         ' The Dip column uses the same Dump-to-degrees conversion as the ring
                         ' export.
-                        stry.AppendFormat(collarRowFormat, rng.Id, currentHole.Id, (rng.Dump + LocalConstants.PIOVER2) * 180 / Math.PI, collarX, collarY, collarZ, toeX, toeY, toeZ, pivotDistance, diameterConverter.ConvertFromBase(currentHole.Radius * 2), If(useCollarDip, "mm", "in"), currentCharge.Explosive.Name, fromDepth, toDepth)
+                        stry.AppendFormat(collarRowFormat, rng.Id, currentHole.Id, (rng.Dump + (Math.PI / 2)) * 180 / Math.PI, collarX, collarY, collarZ, toeX, toeY, toeZ, pivotDistance, diameterConverter.ConvertFromBase(currentHole.Radius * 2), If(useCollarDip, "mm", "in"), currentCharge.Explosive.Name, fromDepth, toDepth)
                         stry.AppendLine()
                     Next
 
                 Else
-                    stry.AppendFormat(collarRowFormat, rng.Id, currentHole.Id, (rng.Dump + LocalConstants.PIOVER2) * 180 / Math.PI, collarX, collarY, collarZ, toeX, toeY, toeZ, pivotDistance, diameterConverter.ConvertFromBase(currentHole.Radius * 2), If(useCollarDip, "mm", "in"), String.Empty, String.Empty, String.Empty)
+                    stry.AppendFormat(collarRowFormat, rng.Id, currentHole.Id, (rng.Dump + (Math.PI / 2)) * 180 / Math.PI, collarX, collarY, collarZ, toeX, toeY, toeZ, pivotDistance, diameterConverter.ConvertFromBase(currentHole.Radius * 2), If(useCollarDip, "mm", "in"), String.Empty, String.Empty, String.Empty)
                     stry.AppendLine()
                 End If
 

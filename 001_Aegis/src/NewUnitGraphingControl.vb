@@ -975,6 +975,37 @@ Public Class NewUnitGraphingControl
         Private _secondDerivatives As Double()
 
         ''' <summary>
+        ''' The natural cubic spline through the series' points (taken in X order; their second
+        ''' derivative is zero at both ends), as GetValue evaluates it.
+        ''' </summary>
+        Public Sub New(ByVal points As List(Of System.Windows.Forms.DataVisualization.Charting.DataPoint))
+            Dim ordered = points.OrderBy(Function(p) p.XValue).ToList()
+            Dim n As Integer = ordered.Count
+            _xValues = ordered.Select(Function(p) p.XValue).ToArray()
+            _yValues = ordered.Select(Function(p) p.YValues(0)).ToArray()
+            _intervals = New Double(n - 1) {}
+            _secondDerivatives = New Double(n - 1) {}
+            For i As Integer = 1 To n - 1
+                _intervals(i) = _xValues(i) - _xValues(i - 1)
+            Next
+            ' The unknowns are the second derivatives at the inner knots 1 .. n - 2.
+            Dim m As Integer = n - 2
+            If m < 1 Then Return
+            Dim lower(m) As Double, diagonal(m) As Double, upper(m) As Double, rhs(m) As Double
+            For i As Integer = 1 To m
+                lower(i) = _intervals(i)
+                diagonal(i) = 2 * (_intervals(i) + _intervals(i + 1))
+                upper(i) = _intervals(i + 1)
+                rhs(i) = 6 * ((_yValues(i + 1) - _yValues(i)) / _intervals(i + 1) - (_yValues(i) - _yValues(i - 1)) / _intervals(i))
+            Next
+            SolveTridiagonal(lower, diagonal, upper, rhs, m)
+            For i As Integer = 1 To m
+                _secondDerivatives(i) = rhs(i)
+            Next
+        End Sub
+
+
+        ''' <summary>
         ''' Solves a tridiagonal system using 1-based indices 1 to n. The forward pass overwrites
         ''' lower, diagonal and rhs in the caller's arrays, and rhs ends up holding the solution.
         ''' </summary>
@@ -990,7 +1021,7 @@ Public Class NewUnitGraphingControl
                 diagonal(i) = diagonal(i) - lower(i) * upper(i - 1)
                 rhs(i) = rhs(i) - lower(i) * rhs(i - 1)
             Next
-            rhs(i) = rhs(i) / diagonal(i)
+            rhs(n) = rhs(n) / diagonal(n)
             ' Back substitution runs from n - 1 down to 1.
             For i = n - 1 To 1 Step -1
                 rhs(i) = (rhs(i) - upper(i) * rhs(i + 1)) / diagonal(i)

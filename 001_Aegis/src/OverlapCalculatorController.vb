@@ -48,6 +48,23 @@ Public Class OverlapCalculatorController
 
 #End Region
 
+    Public Sub New()
+    End Sub
+
+    ''' <summary>The calculator as a saved workbook kept it.</summary>
+    Public Sub New(breakRadius As Double, spacing As Double, spacingOverlap As Double, calculateSpacingOverlap As Boolean,
+                   burden As Double, burdenOverlap As Double, calculateBurdenOverlap As Boolean, comments As String, name As String)
+        Me.BreakRadius = breakRadius
+        Me.CalculateSpacingOverlap = calculateSpacingOverlap
+        Me.CalculateBurdenOverlap = calculateBurdenOverlap
+        Me.Spacing = spacing
+        Me.SpacingOverlap = spacingOverlap
+        Me.Burden = burden
+        Me.BurdenOverlap = burdenOverlap
+        Me.Comments = comments
+        Me.Name = name
+    End Sub
+
 #Region " Public Properties "
 
     Public Property BreakRadius() As Double

@@ -216,7 +216,7 @@ Partial Class PathEditor
         Me.CoordinateGrid.DataSource = Nothing
         Me.CoordinateGrid.DefaultRowHeight = 0
         Me.CoordinateGrid.DisplayBaseUnits = False
-        Me.CoordinateGrid.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.Horizontal
+        Me.CoordinateGrid.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.HorizontalOnly
         Me.CoordinateGrid.GridTitle = Nothing
         Me.CoordinateGrid.HScrollOffset = 0
         Me.CoordinateGrid.InitialActiveRow = DevComponents.DotNetBar.SuperGrid.RelativeRow.FirstRow

@@ -11,6 +11,15 @@ Public Class PathEditor
     Partial Public Class PolylineCoordinate
         Implements INotifyPropertyChanged
 
+        Public Sub New()
+        End Sub
+
+        Public Sub New(x As Double, y As Double, z As Double)
+            _x = x
+            _y = y
+            _z = z
+        End Sub
+
         Private _x As Double
         Public Property x As Double
             Get
@@ -76,6 +85,30 @@ Public Class PathEditor
 
     Protected _current_path As AegisPath
     Protected _is_reference_line As Boolean
+
+    ''' <summary>The form alone, for the designer; derived editors call New(globalSettings, path).</summary>
+    Protected Sub New()
+        InitializeComponent()
+    End Sub
+
+    ''' <summary>
+    ''' Edits the vertices of a project path in a grid; the path in the project is replaced on
+    ''' Apply and OK, and put back as it was on Cancel.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, path As AegisPath)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _chosen_path = path
+        _original_path = path
+        _current_path = path
+        _polyline_coordinates = New List(Of PolylineCoordinate)(path.points.Select(Function(p) New PolylineCoordinate(p.x, p.y, p.z)))
+        AddHandler FormClosing, AddressOf PathEditor_FormClosing
+        AddHandler CoordinateGrid.AfterEdit, AddressOf CoordinateGrid_AfterEdit
+        AddHandler CoordinateGrid.SelectionChanged, AddressOf CoordinateGrid_SelectionChanged
+        RefreshGrid()
+        UpdateLineLengthTextbox()
+        EnableDisableRemoveButton()
+    End Sub
 
     Private Sub btn_ok_Click(sender As Object, e As EventArgs) Handles btn_ok.Click
         DialogResult = DialogResult.OK
@@ -312,7 +345,7 @@ Public Class PathEditor
     Private Sub RefreshGrid()
         CoordinateGrid.DataSource = Nothing
         InitializeGrid()
-        CoordinateGrid.SetDataSource(_polyline_coordinates)
+        CoordinateGrid.DataSource = _polyline_coordinates
     End Sub
 
     ''' <summary>

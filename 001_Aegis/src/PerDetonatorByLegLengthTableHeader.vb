@@ -106,7 +106,7 @@ Public Class PerDetonatorByLegLengthTableHeader
                 Me.Value = CType(value, TableField)
                 ' Only the Detonator text carries a length next to the name, so only it gets the
                 ' combined unit postfix.
-                UnitPostfix = If(value = TableField.Detonator, TableHeader.PostfixOptions.CombinedUnit, TableHeader.PostfixOptions.NoUnit)
+                UnitPostfix = If(value = TableField.Detonator, TableHeader.PostfixOptions.Values, TableHeader.PostfixOptions.None)
                 setUnitConverter()
                 OnPropertyChanged("Value")
             End If

@@ -33,7 +33,7 @@ Public Class PivotNameFormatGrid
 
         columnText = New DevComponents.DotNetBar.SuperGrid.GridColumn(My.Resources.UI_Strings.str_Style) With {
             .DataPropertyName = PivotNameFormatSettings.PI_TEXT_STYLE,
-            .EditorType = GetType(AwesomeMaskedTextBoxAdapter),
+            .EditorType = GetType(CalteNor.EditControlTextStylePickerButton),
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.None,
             .FillWeight = 30}
         columnX = New CalteNor.GridColumnDoubleWithUnits(My.Resources.UI_Strings.str_per_slot_hole_table_x) With {

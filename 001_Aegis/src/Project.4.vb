@@ -270,6 +270,29 @@ Partial Public Class Project
         End Get
     End Property
 
+    ''' <summary>A copy of the plane joins the project's planes, named after it with the first free number, e.g. "Plane 1 (2)".</summary>
+    Public Sub AddClonedPlane(plane As AegisPlane)
+        If plane Is Nothing Then Return
+        _CADPlanes.Add(plane.Clone(FreeCopyName(plane.ID, _CADPlanes.OfType(Of AegisPlane).Select(Function(p) p.ID))))
+    End Sub
+
+    ''' <summary>A copy of the polyline (or of a ring set's reference line) joins the project's polylines, named as AddClonedPlane names planes.</summary>
+    Public Sub AddClonedPolyline(path As AegisPath)
+        If path Is Nothing Then Return
+        Dim copy = path.Clone()
+        copy.Id = FreeCopyName(path.Id, _CADPaths.OfType(Of AegisPath).Select(Function(p) p.Id))
+        _CADPaths.Add(copy)
+    End Sub
+
+    Private Shared Function FreeCopyName(name As String, taken As IEnumerable(Of String)) As String
+        Dim names = New HashSet(Of String)(taken.Where(Function(t) t IsNot Nothing))
+        Dim n As Integer = 2
+        While names.Contains(String.Format("{0} ({1})", name, n))
+            n += 1
+        End While
+        Return String.Format("{0} ({1})", name, n)
+    End Function
+
     Public ReadOnly Property CADRingSetReferenceLinePaths As ObservableCollectionWithElementPropertyChanged(Of CADLinearPath)
         Get
             Return _CADRingSetReferenceLinePaths

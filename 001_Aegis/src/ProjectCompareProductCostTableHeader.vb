@@ -238,14 +238,14 @@ Public Class ProjectCompareProductCostTableHeader
     End Function
 
     ''' <summary>
-    ''' Collection editor for the <see cref="CostItemEditable"/> class, used to add
+    ''' Collection editor for the <see cref="ProjectCompareProductCostTableHeader"/> class, used to add
     ''' new cost items by the user.
     ''' </summary>
     Public Class CollectionEditor
         Inherits System.ComponentModel.Design.CollectionEditor
 
         ''' <summary>
-        ''' Collection editor for the <see cref="CostItemEditable"/> class, used to add
+        ''' Collection editor for the <see cref="ProjectCompareProductCostTableHeader"/> class, used to add
         ''' new cost items by the user.
         ''' </summary>
         ''' <param name="type">collection instance type</param>
@@ -255,12 +255,12 @@ Public Class ProjectCompareProductCostTableHeader
 
         ''' <summary>
         ''' Restricts the types that are being used to allow creation of new
-        ''' items to types deriving from <see cref="CostItemEditable"/>.
+        ''' items to types deriving from <see cref="ProjectCompareProductCostTableHeader"/>.
         ''' </summary>
         ''' <returns>array of possible item types</returns>
         Protected Overrides Function CreateNewItemTypes() As Type()
-            ' Only CostItemEditable itself is offered when the user adds a new item.
-            Return {GetType(CostItemEditable)}
+            ' Only ProjectCompareProductCostTableHeader itself is offered when the user adds a new item.
+            Return {GetType(ProjectCompareProductCostTableHeader)}
         End Function
     End Class
 

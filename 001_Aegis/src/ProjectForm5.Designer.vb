@@ -449,7 +449,7 @@ Partial Class ProjectForm5
         Me.MineContactGrid.DataSource = Nothing
         Me.MineContactGrid.DefaultRowHeight = 0
         Me.MineContactGrid.DisplayBaseUnits = False
-        Me.MineContactGrid.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.ColumnLines
+        Me.MineContactGrid.GridStyle = Stroma.Grid.GridControl.GridLinesDisplayType1.VerticalOnly
         Me.MineContactGrid.GridTitle = Nothing
         Me.MineContactGrid.HScrollOffset = 0
         Me.MineContactGrid.InitialActiveRow = DevComponents.DotNetBar.SuperGrid.RelativeRow.FirstRow

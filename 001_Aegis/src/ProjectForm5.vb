@@ -249,7 +249,7 @@ Public Partial Class ProjectForm5
 
             MineIDLabel2.Text = String.Format(My.Resources.UI_Strings.str_Mine_ID, activeMine.MineID)
             BindMineLocations()
-            MineContactGrid.BindToCollection(Of MineContact)(activeMine.Contacts)
+            MineContactGrid.DataSource = activeMine.Contacts
             LocationNameComboBox2.Enabled = True
             MineLevelTextbox.Enabled = True
             WorkPlaceTextbox.Enabled = True

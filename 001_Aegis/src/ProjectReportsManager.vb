@@ -10,6 +10,14 @@ Public Class ProjectReportsManager
     Private Col4 As GridColumn
     Private Col5 As GridColumn
 
+    ''' <summary>The report manager of the settings' active project.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        Controller = New ProjectReportsManagerController(globalSettings?.ActiveProject)
+        SetupGridData()
+    End Sub
+
     ''' <summary>
     ''' Controller must already be set, because its ReportInfoObjects list becomes the grid's data
     ''' source.

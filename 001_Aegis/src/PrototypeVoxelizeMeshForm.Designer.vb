@@ -26,15 +26,15 @@ Partial Class PrototypeVoxelizeMeshForm
 	' コード エディターを使って変更しないでください。
     Friend WithEvents PanelEx1 As PanelEx
     Friend WithEvents ButtonX1 As ButtonX
-    Friend WithEvents ComboSelectedMesh As Controls.ComboBoxEx
+    Friend WithEvents ComboSelectedMesh As DevComponents.DotNetBar.Controls.ComboBoxEx
     Friend WithEvents LabelX1 As LabelX
-    Friend WithEvents GroupPanel1 As Controls.GroupPanel
+    Friend WithEvents GroupPanel1 As DevComponents.DotNetBar.Controls.GroupPanel
     Friend WithEvents ButtonCancel As ButtonX
     Friend WithEvents ButtonOK As ButtonX
-    Friend WithEvents ProgressBarX1 As Controls.ProgressBarX
+    Friend WithEvents ProgressBarX1 As DevComponents.DotNetBar.Controls.ProgressBarX
     Friend WithEvents UnitNumericDisplayTextbox1 As UnitNumericDisplayTextbox
-    Friend WithEvents ComboBoxEx2 As Controls.ComboBoxEx
-    Friend WithEvents TextBoxX1 As Controls.TextBoxX
+    Friend WithEvents ComboBoxEx2 As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents TextBoxX1 As DevComponents.DotNetBar.Controls.TextBoxX
     Friend WithEvents LabelX5 As LabelX
     Friend WithEvents LabelX4 As LabelX
     Friend WithEvents LabelX3 As LabelX

@@ -110,7 +110,7 @@ Public Class PyrotechnicDelaysChartControl
                 ' Binds to the Delay property of DetonatorDelay.
                 .DataPropertyName = "Delay"
                 .DisplayTrailingZeros = True
-                .DecimalDigits = 2
+                .DisplayedDigits = 2
                 .MinAllowedValue = 0
                 .ShowZeroValue = True
             End With
@@ -139,7 +139,7 @@ Public Class PyrotechnicDelaysChartControl
                 .DisplayTrailingZeros = True
                 ' The value is still a Double. Numbers that show the same with no decimals, such
                 ' as 2 and 2.4, differ in the duplicate check.
-                .DecimalDigits = 0
+                .DisplayedDigits = 0
                 .MinAllowedValue = 0
                 .ShowZeroValue = True
             End With

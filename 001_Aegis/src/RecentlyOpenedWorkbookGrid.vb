@@ -133,7 +133,7 @@ Public Class RecentlyOpenedWorkbookGrid
             .DataPropertyName = Width.GetType.Name,
             .DataType = GetType(String),
             .EnableHeaderMarkup = True,
-            .EditorType = GetType(Aegis.CalcSourceFilePathSelectEditor)
+            .EditorType = GetType(DevComponents.DotNetBar.SuperGrid.GridTextBoxXEditControl)
             }
         Dim CreatedByHeader As GridColumn = New GridColumn(My.Resources.UI_Strings.str_Created_By) With {
             .AutoSizeMode = ColumnAutoSizeMode.ColumnHeader,
@@ -143,7 +143,7 @@ Public Class RecentlyOpenedWorkbookGrid
             .DataPropertyName = Width.GetType.Name,
             .DataType = GetType(String),
             .EnableHeaderMarkup = True,
-            .EditorType = GetType(Aegis.CalcSourceFilePathSelectEditor)
+            .EditorType = GetType(DevComponents.DotNetBar.SuperGrid.GridTextBoxXEditControl)
             }
         Dim LastOpenedHeader As GridColumn = New GridColumn(My.Resources.UI_Strings.str_Last_Opened) With {
             .AutoSizeMode = ColumnAutoSizeMode.ColumnHeader,
@@ -153,7 +153,7 @@ Public Class RecentlyOpenedWorkbookGrid
             .DataPropertyName = Width.GetType.Name,
             .DataType = GetType(String),
             .EnableHeaderMarkup = True,
-            .EditorType = GetType(DateTimePickerStromaGridEditControl)
+            .EditorType = GetType(DevComponents.DotNetBar.SuperGrid.GridDateTimePickerEditControl)
             }
         Dim LastModifiedHeader As GridColumn = New GridColumn(My.Resources.UI_Strings.str_Last_Modified) With {
             .AutoSizeMode = ColumnAutoSizeMode.ColumnHeader,
@@ -163,7 +163,7 @@ Public Class RecentlyOpenedWorkbookGrid
             .DataPropertyName = Width.GetType.Name,
             .DataType = GetType(String),
             .EnableHeaderMarkup = True,
-            .EditorType = GetType(DateTimePickerStromaGridEditControl)
+            .EditorType = GetType(DevComponents.DotNetBar.SuperGrid.GridDateTimePickerEditControl)
             }
 
         Dim CreatedHeader As GridColumn = New GridColumn(My.Resources.UI_Strings.str_Created) With {
@@ -174,7 +174,7 @@ Public Class RecentlyOpenedWorkbookGrid
             .DataPropertyName = Width.GetType.Name,
             .DataType = GetType(String),
             .EnableHeaderMarkup = True,
-            .EditorType = GetType(DateTimePickerStromaGridEditControl)
+            .EditorType = GetType(DevComponents.DotNetBar.SuperGrid.GridDateTimePickerEditControl)
         }
         Dim PathHeader As GridColumn = New GridColumn(My.Resources.UI_Strings.str_Location) With {
             .AutoSizeMode = ColumnAutoSizeMode.Fill,
@@ -184,7 +184,7 @@ Public Class RecentlyOpenedWorkbookGrid
             .DataPropertyName = Width.GetType.Name,
             .DataType = GetType(String),
             .EnableHeaderMarkup = True,
-            .EditorType = GetType(Aegis.CalcSourceFilePathSelectEditor)
+            .EditorType = GetType(DevComponents.DotNetBar.SuperGrid.GridTextBoxXEditControl)
         }
         ' The order of these Add calls sets the left-to-right order of the columns.
         SuperGridControl1.PrimaryGrid.Columns.Add(WorkbookHeader)

@@ -4,6 +4,16 @@ Imports UUBase
 Public Class ReferenceLineCoordinateTableItem_DEPRECATED
     Inherits CustomTableWithTotalsItem
 
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
     <Editor(GetType(PerReferenceLineCoordinateTableHeader_DEPRECATED.CollectionEditor), GetType(System.Drawing.Design.UITypeEditor))>
     Public ReadOnly Property Columns As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of TableHeader)
         Get

@@ -22,8 +22,9 @@ Partial Public Class ReflectionCalculatorView
             ' The base class applies the units first, then the controller is refreshed with them.
             MyBase.Units = value
 
-            ' Refresh our own myController
-            UpdateController()
+            ' The unit inputs and the chart title follow the new units.
+            InitializeUnitInputs()
+            UpdateReflectionUnitChargeControlText()
         End Set
 
     End Property
@@ -415,6 +416,21 @@ Partial Public Class ReflectionCalculatorView
         AddHandler DoubleLogChartControl1.PropertyChanged, AddressOf ChartPropertyChanged
 
 
+    End Sub
+
+    ''' <summary>
+    ''' A chart's display units changed: the metric option follows both charts (checked while both
+    ''' show base units) and the chart title is written again in the new units.
+    ''' </summary>
+    Private Sub ChartPropertyChanged(sender As Object, e As PropertyChangedEventArgs)
+        If e.PropertyName = NameOf(DoubleLogChartControl1.DisplayBaseUnits) Then
+            Me.btn_options.MetricChecked = Me.HyperbolaChart1.DisplayBaseUnits AndAlso Me.DoubleLogChartControl1.DisplayBaseUnits
+            UpdateReflectionUnitChargeControlText()
+        End If
+    End Sub
+
+    Private Sub HyperbolaChartPropertyChanged(sender As Object, e As PropertyChangedEventArgs)
+        ChartPropertyChanged(sender, e)
     End Sub
 
     Private Sub btn_chart_settings_Click(sender As Object, e As EventArgs)

@@ -21,13 +21,21 @@ Partial Public Class ReflectionCalculatorView
         Return True
     End Function
 
+    ''' <summary>Saves the reflection data, separated by the given character, to a file the user picks.</summary>
+    Private Sub report_to_file(separator As Char)
+        Using dialog As New SaveFileDialog() With {.Filter = If(separator = ";"c, "CSV (*.csv)|*.csv", "Text (*.txt)|*.txt"), .OverwritePrompt = True}
+            If dialog.ShowDialog(Me) <> DialogResult.OK Then Return
+            System.IO.File.WriteAllText(dialog.FileName, CompileReflectionDataToExportFormat(separator).ToString())
+        End Using
+    End Sub
+
     Private Sub CopyReflectionStatsToClipboard(a As Char)
         Dim sb As System.Text.StringBuilder = CompileReflectionDataToExportFormat(a)
         My.Computer.Clipboard.SetText(sb.ToString)
     End Sub
 
     Private Function CompileReflectionDataToExportFormat(a As Char) As System.Text.StringBuilder
-        Return CompileReflectionDataToExportFormat(Controller.ReflectionModel, a)
+        Return ReflectionDataExport.CompileReflectionDataToExportFormat(Controller.ReflectionModel, a)
     End Function
 
 End Class

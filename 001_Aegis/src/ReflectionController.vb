@@ -21,6 +21,35 @@ Public Class ReflectionController
 
     Public Shared Title As String = My.Resources.UI_Strings.str_Stress_Distribution
 
+    Public Sub New()
+    End Sub
+
+    ''' <summary>
+    ''' The stress distribution calculator as a saved workbook kept it. The custom stress at the
+    ''' borehole wall is kept by the package only: the calculator has no such input.
+    ''' </summary>
+    Public Sub New(holeDiameter As Double, spacing As Double, burden As Double, explosive As Explosive, rock As Rock,
+                   useCustomSTS As Boolean, customSTS As Double, isWeightScaled As Boolean, attenuationSlope As Double,
+                   rockStrengthRangeSelectedValue As Double, customStressAtBoreholeWall As Double, useCustomStressAtBoreholeWall As Boolean,
+                   comments As String, markers As List(Of PointMarker), originalMarkers As List(Of PointMarker), name As String,
+                   selectedRockTypeIndex As Integer)
+        PatternController.HoleDiameter = holeDiameter
+        PatternController.Spacing = spacing
+        PatternController.Burden = burden
+        Me.SelectedExplosive = explosive
+        Me.SelectedRock = rock
+        Me.UseCustomStaticTensileStrength = useCustomSTS
+        Me.CustomStaticTensileStrength = customSTS
+        Me.IsWeightScaled = isWeightScaled
+        Me.AttenuationSlope = attenuationSlope
+        Me.SelectedRockTypeIndex = selectedRockTypeIndex
+        Me.RockStrengthRangeSelectedValue = rockStrengthRangeSelectedValue
+        If markers IsNot Nothing Then PointMarkers.AddRange(markers)
+        If originalMarkers IsNot Nothing Then Me.OriginalReflectionPointList = New BindingList(Of PointMarker)(originalMarkers)
+        Me.Comments = comments
+        Me.Name = name
+    End Sub
+
     Protected _useCustomStaticTensileStrength As Boolean
     Public Const PI_ROCK_USE_CUSTOM_STS As String = "UseCustomStaticTensileStrength"
     Public Property UseCustomStaticTensileStrength As Boolean

@@ -253,7 +253,7 @@ Partial Public Class ReflectionViewControl
     ''' the display and never reads sender or e.
     ''' </summary>
     Private Sub UnitsChanged(sender As Object, e As EventArgs)
-        RefreshUnitDisplay()
+        update_units()
     End Sub
 
 #End Region

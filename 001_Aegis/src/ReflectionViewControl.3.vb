@@ -43,7 +43,7 @@ Partial Public Class ReflectionViewControl
   Private Sub update_csb_to_tsb_error()
     ' The highlight, the label's visibility and its message all come from the same controller
     ' check, so they cannot disagree.
-    dui_csbtsb.DisplayState = If(Controller.isCSBToTSBRatioValid, CalteNor.IDisplayErrorHighlight.State.Normal, CalteNor.IDisplayErrorHighlight.State.Errors)
+    dui_csbtsb.DisplayState = If(Controller.isCSBToTSBRatioValid, CalteNor.IDisplayErrorHighlight.State.Normal, CalteNor.IDisplayErrorHighlight.State.Warnings)
     lbl_csb_to_tsb_error.Visible = Not Controller.isCSBToTSBRatioValid
     lbl_csb_to_tsb_error.Text = Controller.GetCSBToTSBRatioErrorMessage
   End Sub
@@ -181,15 +181,15 @@ Partial Public Class ReflectionViewControl
   ''' RemoveHandler on a handler that is not attached does nothing.
   ''' </summary>
   Private Sub ReactiveControl1_Load(sender As Object, e As EventArgs)
-    RemoveHandler HyperbolaChart1.PropertyChanged, AddressOf OnHyperbolaPropertyChanged
-    RemoveHandler Me.DoubleLogChartControl1.PropertyChanged, AddressOf OnDoubleLogChartControlPropertyChanged
+    RemoveHandler HyperbolaChart1.PropertyChanged, AddressOf HyperbolaChart1_PropertyChanged
+    RemoveHandler Me.DoubleLogChartControl1.PropertyChanged, AddressOf DoubleLogChartControl1_PropertyChanged
 
     HyperbolaChart1.DisplayBaseUnits = btn_options.MetricChecked
     DoubleLogChartControl1.DisplayBaseUnits = btn_options.MetricChecked
     update_units()
 
-    AddHandler HyperbolaChart1.PropertyChanged, AddressOf OnHyperbolaPropertyChanged
-    AddHandler Me.DoubleLogChartControl1.PropertyChanged, AddressOf OnDoubleLogChartControlPropertyChanged
+    AddHandler HyperbolaChart1.PropertyChanged, AddressOf HyperbolaChart1_PropertyChanged
+    AddHandler Me.DoubleLogChartControl1.PropertyChanged, AddressOf DoubleLogChartControl1_PropertyChanged
   End Sub
 
 
@@ -236,7 +236,7 @@ Partial Public Class ReflectionViewControl
     ' This never returns Nothing. Without a model the builder is empty, which the caller checks
     ' through Length.
     If Not reflection_model Is Nothing Then
-      build = build_text_for_clipboard(reflection_model, sep)
+      build = ReflectionDataExport.CompileReflectionDataToExportFormat(reflection_model, sep)
     Else
       build = New System.Text.StringBuilder
     End If

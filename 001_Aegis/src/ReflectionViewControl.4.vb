@@ -23,7 +23,7 @@ Partial Public Class ReflectionViewControl
             ' The option shows metric only while both charts display base units; switching either
             ' chart off clears it.
             Me.btn_options.MetricChecked = Me.HyperbolaChart1.DisplayBaseUnits AndAlso Me.DoubleLogChartControl1.DisplayBaseUnits
-            Me.UpdateDataGrid()
+            Me.display_reflection_model()
         End If
     End Sub
 
@@ -31,7 +31,7 @@ Partial Public Class ReflectionViewControl
         ' NameOf yields only "DisplayBaseUnits", which also matches this chart's property name.
         If e.PropertyName = NameOf(DoubleLogChartControl1.DisplayBaseUnits) Then
             Me.btn_options.MetricChecked = Me.HyperbolaChart1.DisplayBaseUnits AndAlso Me.DoubleLogChartControl1.DisplayBaseUnits
-            Me.UpdateDataGrid()
+            Me.display_reflection_model()
         End If
     End Sub
 #End Region

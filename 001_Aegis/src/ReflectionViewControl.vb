@@ -36,7 +36,7 @@ Partial Public Class ReflectionViewControl
             ' RefreshComboBoxValues initializes the unit inputs, so it runs before UpdateUnits.
             If _global IsNot Nothing Then
                 RefreshComboBoxValues()
-                UpdateUnits()
+                update_units()
             End If
         End Set
     End Property
@@ -76,6 +76,12 @@ Partial Public Class ReflectionViewControl
             Next
 
         End If
+    End Sub
+
+    ''' <summary>The controller's calculations ran: its markers and model are shown again.</summary>
+    Private Sub OnCalculationsUpdated(sender As Object, e As EventArgs)
+        UpdateFromCalcs()
+        display_reflection_model()
     End Sub
 
     Private Sub RefreshComboBoxValues()

@@ -32,6 +32,17 @@ Imports UUBase.Units
 ''' </summary>
 Public Class ReflectionViewController : Inherits AbstractCalculatorController
 
+    Public Sub New()
+    End Sub
+
+    ''' <summary>The reflection step of the blast design workflow as a saved workbook kept it.</summary>
+    Public Sub New(isWeightScaled As Boolean, comments As String, markers As List(Of PointMarker), originalMarkers As List(Of PointMarker))
+        Me.IsWeightScaled = isWeightScaled
+        If markers IsNot Nothing Then PointMarkers.AddRange(markers)
+        If originalMarkers IsNot Nothing Then Me.OriginalReflectionPointList = New BindingList(Of PointMarker)(originalMarkers)
+        Me.Comments = comments
+    End Sub
+
 #Region "Inputs"
     '--------------------------------
     'Inputs-----------------------------------------------------------------

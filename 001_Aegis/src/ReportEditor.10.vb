@@ -9,8 +9,6 @@ Partial Public Class ReportEditor
     Inherits ChildFormSuperClass
     Implements INotifyPropertyChanged
 
-    Private m_ReportPrintDocument As ReportPrintDocument
-    Private m_ReportPageEditor As ReportPageEditor
 
 #Region "Command_Handlers"
 
@@ -28,15 +26,15 @@ Partial Public Class ReportEditor
         Dim return_form As IdAndDescriptionDialog3
         Do
             ' The template flag is read from m_Report, but the ID and description are read from
-            ' and written to m_ReportPrintDocument.Report.
-            If m_Report Is Nothing = False AndAlso m_ReportPrintDocument?.Report Is Nothing = False Then
+            ' and written to printer.Report.
+            If m_Report Is Nothing = False AndAlso printer?.Report Is Nothing = False Then
                 title = If(m_Report.Template = True, My.Resources.UI_Strings.str_Name_Report_Template, My.Resources.UI_Strings.str_New_Report_Name)
-                name = m_ReportPrintDocument.Report.ID
-                description = m_ReportPrintDocument.Report.Description
+                name = printer.Report.ID
+                description = printer.Report.Description
                 ' The duplicate-name list is built only for templates. It holds the IDs of saved
                 ' templates with the same Type as this report. For an ordinary report Nothing is
                 ' passed.
-                existing_names = If(m_Report.Template = False, Nothing, ReportBinarySaveFactory.LoadReportTemplatesOfType(m_ReportPrintDocument.Report.Type, String.Empty, True).Select(Function(re) re.ID).ToList)
+                existing_names = If(m_Report.Template = False, Nothing, ReportBinarySaveFactory.LoadReportTemplatesOfType(printer.Report.Type, String.Empty, True).Select(Function(re) re.ID).ToList)
                 ' The error text shown for a duplicate name follows the same template/report split
                 ' as the title.
                 duplicate_named_error_msg = If(m_Report.Template = True, My.Resources.UI_Strings.str_report_template_with_that_name1, My.Resources.UI_Strings.str_report_with_that_name_already_exists)
@@ -44,10 +42,10 @@ Partial Public Class ReportEditor
                 return_form.ShowDialog(Me)
                 ' Changes are applied only when the dialog returns OK.
                 If return_form.DialogResult = Windows.Forms.DialogResult.OK Then
-                    m_ReportPrintDocument.Report.ID = return_form.Id
+                    printer.Report.ID = return_form.Id
                     ' A Nothing description from the dialog is stored as an empty string, so this
                     ' path never leaves Description as Nothing.
-                    m_ReportPrintDocument.Report.Description = If(return_form.Description Is Nothing = True, String.Empty, return_form.Description)
+                    printer.Report.Description = If(return_form.Description Is Nothing = True, String.Empty, return_form.Description)
                 End If
             End If
             ' The Do block always runs exactly once.
@@ -65,7 +63,7 @@ Partial Public Class ReportEditor
     Private Sub btn_ring_view_grid_Click(sender As Object, e As EventArgs) Handles btn_ring_view_grid.Click
         Dim rs As IEnumerable(Of IReportItem)
 
-        rs = From ri As Aegis.IReportItem In m_ReportPageEditor.SelectedItemsCollection Where TypeOf ri Is Aegis.RingViewItem
+        rs = From ri As Aegis.IReportItem In report_editor.SelectedItemsCollection Where TypeOf ri Is Aegis.RingViewItem
         For Each r In rs
             Dim rvi As RingViewItem = DirectCast(r, RingViewItem)
             rvi.DisplaySettings.GridSettings.ShowGridLines = Me.btn_ring_view_grid.Checked
@@ -76,12 +74,12 @@ Partial Public Class ReportEditor
 
         ' Each query is re-run over SelectedItemsCollection, so items of several view types in one
         ' selection are all updated.
-        rs = From ri As Aegis.IReportItem In m_ReportPageEditor.SelectedItemsCollection Where TypeOf ri Is Aegis.PlanViewItem
+        rs = From ri As Aegis.IReportItem In report_editor.SelectedItemsCollection Where TypeOf ri Is Aegis.PlanViewItem
         For Each r In rs
             DirectCast(r, PlanViewItem).DisplaySettings.GridSettings.ShowGridLines = Me.btn_ring_view_grid.Checked
         Next
 
-        rs = From ri As Aegis.IReportItem In m_ReportPageEditor.SelectedItemsCollection Where TypeOf ri Is Aegis.BlastPlanViewItem
+        rs = From ri As Aegis.IReportItem In report_editor.SelectedItemsCollection Where TypeOf ri Is Aegis.BlastPlanViewItem
         For Each r In rs
             DirectCast(r, BlastPlanViewItem).DisplaySettings.GridSettings.ShowGridLines = Me.btn_ring_view_grid.Checked
         Next
@@ -96,7 +94,7 @@ Partial Public Class ReportEditor
     ''' </summary>
     Private Sub btn_ring_view_item_settings_Click(sender As Object, e As EventArgs) Handles btn_ring_view_item_settings.Click
 
-        Dim rvs = From ri As Aegis.IReportItem In m_ReportPageEditor.SelectedItemsCollection Where TypeOf ri Is Aegis.LongSectionView
+        Dim rvs = From ri As Aegis.IReportItem In report_editor.SelectedItemsCollection Where TypeOf ri Is Aegis.LongSectionView
 
 
         ' Count enumerates the lazy query, and rvs(0) enumerates it again, so the selection must
@@ -107,26 +105,26 @@ Partial Public Class ReportEditor
             Return
         End If
 
-        Dim bpvis = From ri As Aegis.IReportItem In m_ReportPageEditor.SelectedItemsCollection Where TypeOf ri Is Aegis.BlastPlanViewItem
+        Dim bpvis = From ri As Aegis.IReportItem In report_editor.SelectedItemsCollection Where TypeOf ri Is Aegis.BlastPlanViewItem
 
         If bpvis.Count() = 1 Then
             Dim bidf As New BlastPlanViewItemDisplaySettingsForm(Me._global, DirectCast(bpvis(0), BlastPlanViewItem).DisplaySettings)
             bidf.ShowDialog(Me)
             Return
         End If
-        Dim rrvs = From ri As Aegis.IReportItem In m_ReportPageEditor.SelectedItemsCollection Where TypeOf ri Is Aegis.RingViewItem
+        Dim rrvs = From ri As Aegis.IReportItem In report_editor.SelectedItemsCollection Where TypeOf ri Is Aegis.RingViewItem
 
 
         If rrvs.Count = 1 Then
 
             ' Only the ring view form is given the report-wide ReportSettings as well as the
             ' item's own display settings.
-            Dim rvidf As New RingViewItemDisplaySettingsForm(Me._global, DirectCast(rrvs(0), RingViewItem).DisplaySettings, Me.m_ReportPrintDocument.Report.ReportSettings)
+            Dim rvidf As New RingViewItemDisplaySettingsForm(Me._global, DirectCast(rrvs(0), RingViewItem).DisplaySettings, Me.printer.Report.ReportSettings)
             rvidf.ShowDialog(Me)
             Return
         End If
 
-        Dim prvs = From ri As Aegis.IReportItem In m_ReportPageEditor.SelectedItemsCollection Where TypeOf ri Is Aegis.PlanViewItem
+        Dim prvs = From ri As Aegis.IReportItem In report_editor.SelectedItemsCollection Where TypeOf ri Is Aegis.PlanViewItem
 
 
         If prvs.Count = 1 Then
@@ -141,9 +139,9 @@ Partial Public Class ReportEditor
 
     Private Sub btn_slot_grid_Click(sender As Object, e As EventArgs) Handles btn_slot_grid.Click
         ' Returns without error when no page editor is set.
-        If Me.m_ReportPageEditor Is Nothing Then Return
+        If Me.report_editor Is Nothing Then Return
         ' Only SlotViewItems are changed. Other selected items are skipped by the TryCast.
-        For Each i In Me.m_ReportPageEditor.SelectedItemsCollection
+        For Each i In Me.report_editor.SelectedItemsCollection
             Dim svi As SlotViewItem = TryCast(i, SlotViewItem)
             If svi Is Nothing = False Then
                 svi.ShowGrid = Me.btn_slot_grid.Checked
@@ -157,7 +155,7 @@ Partial Public Class ReportEditor
     ''' selected slot views do nothing.
     ''' </summary>
     Private Sub mi_slot_grid_settings_Click(sender As Object, e As EventArgs) Handles mi_slot_grid_settings.Click
-        Dim svis As IEnumerable(Of IReportItem) = Me.m_ReportPageEditor.SelectedItemsCollection.Where(Function(i As IReportItem) As Boolean
+        Dim svis As IEnumerable(Of IReportItem) = Me.report_editor.SelectedItemsCollection.Where(Function(i As IReportItem) As Boolean
                                                                                                           Return TypeOf i Is SlotViewItem
                                                                                                       End Function)
 
@@ -178,162 +176,162 @@ Partial Public Class ReportEditor
     ''' number can mean something else in another item class.
     ''' </summary>
     Private Sub mi_project_explosives_Click(sender As Object, e As EventArgs) Handles mi_project_explosives.Click
-        m_ReportPageEditor.InsertionParameter = 1
-        m_ReportPageEditor.InsertionType = GetType(Aegis.ProjectTableItem)
+        report_editor.InsertionParameter = 1
+        report_editor.InsertionType = GetType(Aegis.ProjectTableItem)
     End Sub
 
 
     Private Sub mi_scenario_explosive_table_Click(sender As Object, e As EventArgs) Handles mi_scenario_explosive_table.Click
-        m_ReportPageEditor.InsertionParameter = 2
-        m_ReportPageEditor.InsertionType = GetType(Aegis.ProjectTableItem)
+        report_editor.InsertionParameter = 2
+        report_editor.InsertionType = GetType(Aegis.ProjectTableItem)
     End Sub
 
 
     Private Sub mi_ringset_explosives_Click(sender As Object, e As EventArgs) Handles mi_ringset_explosives.Click
-        m_ReportPageEditor.InsertionParameter = 3
-        m_ReportPageEditor.InsertionType = GetType(Aegis.ProjectTableItem)
+        report_editor.InsertionParameter = 3
+        report_editor.InsertionType = GetType(Aegis.ProjectTableItem)
     End Sub
 
     Private Sub ProjectTableSegment4_Click(sender As Object, e As EventArgs)
-        m_ReportPageEditor.InsertionParameter = 4
-        m_ReportPageEditor.InsertionType = GetType(Aegis.ProjectTableItem)
+        report_editor.InsertionParameter = 4
+        report_editor.InsertionType = GetType(Aegis.ProjectTableItem)
     End Sub
 
     Private Sub mi_scenario_detonator_cost_Click(sender As Object, e As EventArgs) Handles mi_scenario_detonator_cost.Click
-        m_ReportPageEditor.InsertionParameter = 2
-        m_ReportPageEditor.InsertionType = GetType(Aegis.ScenarioCostTableItem)
+        report_editor.InsertionParameter = 2
+        report_editor.InsertionType = GetType(Aegis.ScenarioContext_ProductTable)
     End Sub
 
     Private Sub mi_ringset_detonator_costs_Click(sender As Object, e As EventArgs) Handles mi_ringset_detonator_costs.Click
-        m_ReportPageEditor.InsertionParameter = 2
-        m_ReportPageEditor.InsertionType = GetType(Aegis.RingSetCostTableItem)
+        report_editor.InsertionParameter = 2
+        report_editor.InsertionType = GetType(Aegis.RingsetContext_ProductTable)
     End Sub
 
     Private Sub mi_ring_explosive_costs_Click(sender As Object, e As EventArgs) Handles mi_ring_explosive_costs.Click
-        m_ReportPageEditor.InsertionParameter = 3
-        m_ReportPageEditor.InsertionType = GetType(Aegis.RingCostTableItem)
+        report_editor.InsertionParameter = 3
+        report_editor.InsertionType = GetType(Aegis.RingContext_ProductTable)
     End Sub
 
     Private Sub mi_blast_explosive_costs_Click(sender As Object, e As EventArgs) Handles mi_blast_explosive_costs.Click
-        m_ReportPageEditor.InsertionParameter = 3
-        m_ReportPageEditor.InsertionType = GetType(Aegis.BlastTableItem)
+        report_editor.InsertionParameter = 3
+        report_editor.InsertionType = GetType(Aegis.BlastContext_ProductTable)
     End Sub
 
 
     Private Sub mi_scenario_costs_Click(sender As Object, e As EventArgs) Handles mi_scenario_costs.Click
         ' This handler sets only InsertionType. InsertionParameter is not reset, so it keeps
         ' whatever value the previous pick left.
-        m_ReportPageEditor.InsertionType = GetType(Aegis.ScenarioTotalCostTableItem)
+        report_editor.InsertionType = GetType(Aegis.ScenarioContext_AllCostItemsTable)
     End Sub
 
     Private Sub mi_ringset_costs_Click(sender As Object, e As EventArgs) Handles mi_ringset_costs.Click
-        m_ReportPageEditor.InsertionType = GetType(Aegis.RingSetTotalCostTableItem)
+        report_editor.InsertionType = GetType(Aegis.RingsetContext_AllCostItemsTable)
     End Sub
 
     Private Sub RingTotalCosts_Click(sender As Object, e As EventArgs)
-        m_ReportPageEditor.InsertionType = GetType(Aegis.RingTotalCostTableItem)
+        report_editor.InsertionType = GetType(Aegis.RingContext_AllCostItemsTable)
     End Sub
 
 
     Private Sub mi_blast_costs_Click(sender As Object, e As EventArgs) Handles mi_blast_costs.Click
-        m_ReportPageEditor.InsertionType = GetType(Aegis.BlastCostTableItem)
+        report_editor.InsertionType = GetType(Aegis.BlastContext_AllCostItemsTable)
     End Sub
 
 
     Private Sub mi_slot_explosive_costs_Click(sender As Object, e As EventArgs) Handles mi_slot_explosive_costs.Click
-        m_ReportPageEditor.InsertionParameter = 3
-        m_ReportPageEditor.InsertionType = GetType(Aegis.SlotTableItem)
+        report_editor.InsertionParameter = 3
+        report_editor.InsertionType = GetType(Aegis.SlotTableItem)
     End Sub
 
     Private Sub BlastDetonatorCosts_Click(sender As Object, e As EventArgs)
-        m_ReportPageEditor.InsertionParameter = 2
-        m_ReportPageEditor.InsertionType = GetType(Aegis.BlastTableItem)
+        report_editor.InsertionParameter = 2
+        report_editor.InsertionType = GetType(Aegis.BlastContext_ProductTable)
     End Sub
 
 
     Private Sub mi_blast_primer_costs_Click(sender As Object, e As EventArgs) Handles mi_blast_primer_costs.Click
-        m_ReportPageEditor.InsertionParameter = 1
-        m_ReportPageEditor.InsertionType = GetType(Aegis.BlastTableItem)
+        report_editor.InsertionParameter = 1
+        report_editor.InsertionType = GetType(Aegis.BlastContext_ProductTable)
     End Sub
 
     Private Sub ScenarioBlastCosts_Click(sender As Object, e As EventArgs)
-        m_ReportPageEditor.InsertionType = GetType(Aegis.ScenarioBlastCostTableItem)
+        report_editor.InsertionType = GetType(Aegis.ScenarioContext_BlastCostsItemsTable)
     End Sub
 
 
     Private Sub mi_scenario_ring_costs_Click(sender As Object, e As EventArgs) Handles mi_scenario_ring_costs.Click
-        m_ReportPageEditor.InsertionType = GetType(Aegis.ScenarioRingCostTableItem)
+        report_editor.InsertionType = GetType(Aegis.ScenarioContext_RingCostItemsTable)
     End Sub
 
     Private Sub ScenarioRingSetCosts_Click(sender As Object, e As EventArgs)
-        m_ReportPageEditor.InsertionType = GetType(Aegis.ScenarioRingSetCostTableItem)
+        report_editor.InsertionType = GetType(Aegis.ScenarioContext_RingsetCostsItemsTable)
     End Sub
 
     Private Sub mi_ring_context_hole_costs_Click(sender As Object, e As EventArgs) Handles mi_ring_context_hole_costs.Click
-        m_ReportPageEditor.InsertionType = GetType(Aegis.RingHoleCostTableItem)
+        report_editor.InsertionType = GetType(Aegis.RingContext_HoleCostItemsTable)
     End Sub
 
     Private Sub SlotCosts_Click(sender As Object, e As EventArgs)
-        m_ReportPageEditor.InsertionType = GetType(Aegis.SlotCostTableItem)
+        report_editor.InsertionType = GetType(Aegis.SlotContext_CostTable)
     End Sub
 
     Private Sub mi_ringset_ring_costs_Click(sender As Object, e As EventArgs) Handles mi_ringset_ring_costs.Click
-        m_ReportPageEditor.InsertionType = GetType(Aegis.RingSetRingCostTableItem)
+        report_editor.InsertionType = GetType(Aegis.RingsetContext_RingCostItemsTable)
     End Sub
 
     Private Sub SlotDetonatorCosts_Click(sender As Object, e As EventArgs)
-        Me.m_ReportPageEditor.InsertionParameter = 2
-        m_ReportPageEditor.InsertionType = GetType(Aegis.SlotTableItem)
+        Me.report_editor.InsertionParameter = 2
+        report_editor.InsertionType = GetType(Aegis.SlotTableItem)
     End Sub
 
     Private Sub mi_slot_primer_costs_Click(sender As Object, e As EventArgs) Handles mi_slot_primer_costs.Click
-        m_ReportPageEditor.InsertionParameter = 1
-        m_ReportPageEditor.InsertionType = GetType(Aegis.SlotTableItem)
+        report_editor.InsertionParameter = 1
+        report_editor.InsertionType = GetType(Aegis.SlotTableItem)
     End Sub
 
 
     Private Sub mi_ring_primer_costs_Click(sender As Object, e As EventArgs) Handles mi_ring_primer_costs.Click
-        Me.m_ReportPageEditor.InsertionParameter = 1
-        m_ReportPageEditor.InsertionType = GetType(Aegis.RingCostTableItem)
+        Me.report_editor.InsertionParameter = 1
+        report_editor.InsertionType = GetType(Aegis.RingContext_ProductTable)
     End Sub
 
     Private Sub mi_ring_detonator_costs_Click(sender As Object, e As EventArgs) Handles mi_ring_detonator_costs.Click
-        Me.m_ReportPageEditor.InsertionParameter = 2
-        m_ReportPageEditor.InsertionType = GetType(Aegis.RingCostTableItem)
+        Me.report_editor.InsertionParameter = 2
+        report_editor.InsertionType = GetType(Aegis.RingContext_ProductTable)
     End Sub
 
 
     Private Sub mi_ringset_primer_costs_Click(sender As Object, e As EventArgs) Handles mi_ringset_primer_costs.Click
-        Me.m_ReportPageEditor.InsertionParameter = 1
-        m_ReportPageEditor.InsertionType = GetType(Aegis.RingSetCostTableItem)
+        Me.report_editor.InsertionParameter = 1
+        report_editor.InsertionType = GetType(Aegis.RingsetContext_ProductTable)
     End Sub
 
     Private Sub mi_ringset_explosive_costs_Click(sender As Object, e As EventArgs) Handles mi_ringset_explosive_costs.Click
-        Me.m_ReportPageEditor.InsertionParameter = 3
-        m_ReportPageEditor.InsertionType = GetType(Aegis.RingSetCostTableItem)
+        Me.report_editor.InsertionParameter = 3
+        report_editor.InsertionType = GetType(Aegis.RingsetContext_ProductTable)
     End Sub
 
     Private Sub mi_scenario_explosive_cost_Click(sender As Object, e As EventArgs) Handles mi_scenario_explosive_cost.Click
 
-        Me.m_ReportPageEditor.InsertionParameter = 3
-        m_ReportPageEditor.InsertionType = GetType(Aegis.ScenarioCostTableItem)
+        Me.report_editor.InsertionParameter = 3
+        report_editor.InsertionType = GetType(Aegis.ScenarioContext_ProductTable)
 
     End Sub
 
     Private Sub mi_scenario_primer_cost_Click(sender As Object, e As EventArgs) Handles mi_scenario_primer_cost.Click
 
-        Me.m_ReportPageEditor.InsertionParameter = 1
-        m_ReportPageEditor.InsertionType = GetType(Aegis.ScenarioCostTableItem)
+        Me.report_editor.InsertionParameter = 1
+        report_editor.InsertionType = GetType(Aegis.ScenarioContext_ProductTable)
 
     End Sub
 
 
     Private Sub mi_project_compare_ringset_costs_Click(sender As Object, e As EventArgs) Handles mi_project_compare_ringset_costs.Click
-        m_ReportPageEditor.InsertionType = GetType(Aegis.RingSetCostComparisonTableItem)
+        report_editor.InsertionType = GetType(Aegis.ProjectContext_RingsetCostsItemsTable)
     End Sub
 
     Private Sub mi_project_compare_scenario_costs_Click(sender As Object, e As EventArgs) Handles mi_project_compare_scenario_costs.Click
-        m_ReportPageEditor.InsertionType = GetType(Aegis.ScenarioCostComparisonTableItem)
+        report_editor.InsertionType = GetType(Aegis.ProjectContext_ScenarioCostsItemsTable)
     End Sub
 
     ''' <summary>
@@ -341,28 +339,28 @@ Partial Public Class ReportEditor
     ''' and differ only in the parameter: 3, 2 or 1.
     ''' </summary>
     Private Sub ProjectCompareExplosiveCosts_Click(sender As Object, e As EventArgs)
-        m_ReportPageEditor.InsertionParameter = 3
-        m_ReportPageEditor.InsertionType = GetType(Aegis.RingSetConsumableComparisonTableItem)
+        report_editor.InsertionParameter = 3
+        report_editor.InsertionType = GetType(Aegis.ProjectContext_CompareProductTable)
     End Sub
 
 
     Private Sub mi_project_compare_detonator_costs_Click(sender As Object, e As EventArgs) Handles mi_project_compare_detonator_costs.Click
-        m_ReportPageEditor.InsertionParameter = 2
-        m_ReportPageEditor.InsertionType = GetType(Aegis.RingSetConsumableComparisonTableItem)
+        report_editor.InsertionParameter = 2
+        report_editor.InsertionType = GetType(Aegis.ProjectContext_CompareProductTable)
     End Sub
 
 
     Private Sub mi_project_compare_primer_costs_Click(sender As Object, e As EventArgs) Handles mi_project_compare_primer_costs.Click
-        m_ReportPageEditor.InsertionParameter = 1
-        m_ReportPageEditor.InsertionType = GetType(Aegis.RingSetConsumableComparisonTableItem)
+        report_editor.InsertionParameter = 1
+        report_editor.InsertionType = GetType(Aegis.ProjectContext_CompareProductTable)
     End Sub
 
     Private Sub ProjectComparisonTable_Click(sender As Object, e As EventArgs)
-        m_ReportPageEditor.InsertionType = GetType(Aegis.ProjectComparisonTableItem)
+        report_editor.InsertionType = GetType(Aegis.ComparisonTableItem)
     End Sub
 
     Private Sub ProjectCosts_Click(sender As Object, e As EventArgs)
-        m_ReportPageEditor.InsertionType = GetType(Aegis.ProjectCostTableItem)
+        report_editor.InsertionType = GetType(Aegis.ProjectCostTableItem)
     End Sub
 
 
@@ -371,43 +369,43 @@ Partial Public Class ReportEditor
     ''' with the ring table. This order differs from the 1-2-3 order of the cost tables.
     ''' </summary>
     Private Sub btn_blast_primer_count_Click(sender As Object, e As EventArgs) Handles btn_blast_primer_count.Click
-        Me.m_ReportPageEditor.InsertionParameter = 0
-        m_ReportPageEditor.InsertionType = GetType(Aegis.PrimerTableItem)
+        Me.report_editor.InsertionParameter = 0
+        report_editor.InsertionType = GetType(Aegis.PrimerTableItem)
     End Sub
 
 
     Private Sub btn_r_primer_table_Click(sender As Object, e As EventArgs) Handles btn_r_primer_table.Click
-        Me.m_ReportPageEditor.InsertionParameter = 2
-        m_ReportPageEditor.InsertionType = GetType(Aegis.PrimerTableItem)
+        Me.report_editor.InsertionParameter = 2
+        report_editor.InsertionType = GetType(Aegis.PrimerTableItem)
     End Sub
 
     Private Sub btn_rs_primer_table_Click(sender As Object, e As EventArgs) Handles btn_rs_primer_table.Click
-        Me.m_ReportPageEditor.InsertionParameter = 1
-        m_ReportPageEditor.InsertionType = GetType(Aegis.PrimerTableItem)
+        Me.report_editor.InsertionParameter = 1
+        report_editor.InsertionType = GetType(Aegis.PrimerTableItem)
     End Sub
 
     ''' <summary>
     ''' RingTableItem takes parameters 0 through 3 across this handler and the three that follow.
     ''' </summary>
     Private Sub RingTableSegment0_Click(sender As Object, e As EventArgs)
-        Me.m_ReportPageEditor.InsertionParameter = 0
-        m_ReportPageEditor.InsertionType = GetType(Aegis.RingTableItem)
+        Me.report_editor.InsertionParameter = 0
+        report_editor.InsertionType = GetType(Aegis.RingTableItem)
     End Sub
 
     Private Sub RingTableSegment1_Click(sender As Object, e As EventArgs)
-        Me.m_ReportPageEditor.InsertionParameter = 1
-        m_ReportPageEditor.InsertionType = GetType(Aegis.RingTableItem)
+        Me.report_editor.InsertionParameter = 1
+        report_editor.InsertionType = GetType(Aegis.RingTableItem)
     End Sub
 
 
     Private Sub btn_r_detonator_by_leg_length_Click(sender As Object, e As EventArgs) Handles btn_r_detonator_by_leg_length.Click
-        Me.m_ReportPageEditor.InsertionParameter = 2
-        m_ReportPageEditor.InsertionType = GetType(Aegis.RingTableItem)
+        Me.report_editor.InsertionParameter = 2
+        report_editor.InsertionType = GetType(Aegis.RingTableItem)
     End Sub
 
     Private Sub MenuItem20_Click(sender As Object, e As EventArgs) Handles MenuItem20.Click
-        m_ReportPageEditor.InsertionParameter = 3
-        m_ReportPageEditor.InsertionType = GetType(Aegis.RingTableItem)
+        report_editor.InsertionParameter = 3
+        report_editor.InsertionType = GetType(Aegis.RingTableItem)
     End Sub
 
 #End Region

@@ -9,7 +9,6 @@ Partial Public Class ReportEditor
 
     Dim printer As ReportPrintDocument
     Dim report_editor As ReportPageEditor
-    Dim report_modified As Boolean
 
     Dim _report As Report
     Dim wait_image_gallery As GalleryBuilder2(Of GalleryImageItem)
@@ -126,22 +125,22 @@ Partial Public Class ReportEditor
         End If
 
         PopulatePrinterSettings()
-        SetupPageEditor()
+        InitializeReportPageEditor()
 
         ' This leaves a 20-pixel margin past the page's right and bottom edges so the whole page
         ' can be scrolled into view.
         ClientPanel1.AutoScrollMinSize = New Size(report_editor.Width + 20, report_editor.Height + 20)
 
-        AddHandler report_editor.SaveImageToGallery, AddressOf ReportEditorSaveImage
+        AddHandler report_editor.SaveImageToGallery, AddressOf btn_report_image_gallery_add_Click
         AddHandler report_editor.SelectionChanged, AddressOf ReportEditorSelectionChanged
         AddHandler report_editor.SelectedItemsCollection.ElementPropertyChanged, AddressOf HandlePlanElementChanged
 
         wait_image_gallery = New GalleryBuilder2(Of GalleryImageItem)(_global.ReportImageGallery, My.Resources.UI_Strings.str_Gallery_Item, My.Resources.UI_Strings.str_calmeZo_Aegis_Gallery_Item, False) With {.HeaderText = My.Resources.UI_Strings.str_Gallery_Images, .RemoveIcon = My.Resources.picture_delete_16x16}
         wait_image_gallery.AttachToButtonSpecial(btn_items_gallery, rc_report_items.Font)
-        AddHandler wait_image_gallery.ItemSelected, AddressOf HandleImageSelection
+        AddHandler wait_image_gallery.ItemSelected, AddressOf GalleryBuilder_ItemClicked
         ' This handler is attached only after the checkbox has been set from the report, so that
         ' initial assignment raises no change.
-        AddHandler chb_print_interleave_pages.CheckedChanged, AddressOf interleaved_pages_checked
+        AddHandler chb_print_interleave_pages.CheckedChanged, AddressOf chb_print_interleave_pages_CheckChanged
         SetupVariablesSpace()
         ' This setting is application-wide and affects every form, not just this editor.
         Application.VisualStyleState = VisualStyles.VisualStyleState.ClientAndNonClientAreasEnabled
@@ -171,24 +170,24 @@ Partial Public Class ReportEditor
         btn_ring_view_item_settings.Visible = ring_view_selected.Count = 1
 
         If ring_view_selected.Count > 0 Then
-            HandleRingViewsChanged()
+            UpdateRingLayoutGrid()
         End If
 
         Dim hole_table_selection = From s In report_editor.SelectedItemsCollection Where TypeOf s Is HoleTableItem
         Dim cad_selected As IEnumerable(Of IReportItem) = From s In report_editor.SelectedItemsCollection Where TypeOf s Is CadViewItem
 
         If cad_selected.Count > 0 Then
-            btn_cad_view_settings()
-            cad_view_items()
-            HandleCadViewChanged()
+            UpdateCadView_pan()
+            UpdateCadView_zoom()
+            UpdateCadView_scale()
         End If
 
         Dim slot_selected = From s In report_editor.SelectedItemsCollection Where TypeOf s Is SlotViewItem
 
         If slot_selected.Count > 0 Then
-            btn_hole_layout()
-            btn_slot_gallery()
-            btn_slot_settings()
+            UpdateLayoutGrid()
+            UpdateSlotView()
+            UpdateSlotView_zoom()
         End If
 
 
@@ -201,13 +200,13 @@ Partial Public Class ReportEditor
     Private Sub HandlePlanElementChanged(sender As Object, e As ObservableCollectionWithElementPropertyChanged(Of IReportItem).ElementPropertyChangedEventArgs)
         If TypeOf e.Element Is SlotViewItem Then
             If e.PropertyName = NameOf(SlotViewItem.Mirrored) Then
-                btn_hole_layout()
+                UpdateLayoutGrid()
             End If
         End If
 
         If TypeOf e.Element Is PlanViewItem Then
             If e.PropertyName = NameOf(PlanViewItem.DisplayScale) Then
-                HandleRingViewsChanged()
+                UpdateRingLayoutGrid()
             End If
         End If
 
@@ -215,14 +214,14 @@ Partial Public Class ReportEditor
             ' NameOf yields only the member name, so this matches a DisplayScale change on
             ' BlastPlanViewItem as well.
             If e.PropertyName = NameOf(PlanViewItem.DisplayScale) Then
-                HandleRingViewsChanged()
+                UpdateRingLayoutGrid()
             End If
         End If
 
 
         If TypeOf e.Element Is RingViewItem Then
             If e.PropertyName = NameOf(RingViewItem.To) Then
-                HandleRingViewsChanged()
+                UpdateRingLayoutGrid()
             End If
         End If
 
@@ -300,25 +299,25 @@ Partial Public Class ReportEditor
         ' The parameter picks the line style: 0 is plain, 1 has one arrow and 2 has two arrows,
         ' matching the handler names.
         report_editor.InsertionParameter = 0
-        report_editor.InsertionType = GetType(LineItem)
+        report_editor.InsertionType = GetType(LineReportItem)
     End Sub
 
     Private Sub arrow_line_Click(sender As Object, e As EventArgs) Handles mi_line_arrow.Click
         report_editor.InsertionParameter = 1
-        report_editor.InsertionType = GetType(LineItem)
+        report_editor.InsertionType = GetType(LineReportItem)
     End Sub
 
     Private Sub double_arrow_line_Click(sender As Object, e As EventArgs) Handles mi_line_double_arrow.Click
         report_editor.InsertionParameter = 2
-        report_editor.InsertionType = GetType(LineItem)
+        report_editor.InsertionType = GetType(LineReportItem)
     End Sub
 
     Private Sub item_dimension_Click(sender As Object, e As EventArgs) Handles mi_item_dimension.Click
-        report_editor.InsertionType = GetType(DimensionItem)
+        report_editor.InsertionType = GetType(DimensionReportItem2)
     End Sub
 
     Private Sub item_scale_Click(sender As Object, e As EventArgs) Handles mi_item_scale.Click
-        report_editor.InsertionType = GetType(ScaleBarItem)
+        report_editor.InsertionType = GetType(DrawingScaleReportItem)
     End Sub
 
     Private Sub item_table_Click(sender As Object, e As EventArgs) Handles mi_blast_sequence_table.Click
@@ -326,7 +325,7 @@ Partial Public Class ReportEditor
     End Sub
 
     Private Sub ReportEditor_Closing(sender As Object, e As FormClosingEventArgs)
-        If report_modified Then
+        If m_report_changed Then
             Dim title As String = My.Resources.UI_Strings.str_Closing_Report_Editor_Save_Changes
             Dim msg As String = String.Empty
 

@@ -19,7 +19,6 @@ Partial Public Class ReportEditor
     Private mRingSet As RingSet
     Private mBlast As Blast
     Private mScenario As Scenario
-    Private mIsDirty As Boolean
 
 #End Region
 
@@ -45,7 +44,7 @@ Partial Public Class ReportEditor
         ' Sorts by PaperKind, highest first, so Custom (0) falls to the end. For example, A4 (9)
         ' comes before Letter (1). The enum values are small, so subtracting them cannot overflow.
         paperList.Sort(Function(x, y)
-                           Return CInt(y.PaperKind) - CInt(x.PaperKind)
+                           Return CInt(y.Kind) - CInt(x.Kind)
                        End Function)
 
         Using g As Graphics = Me.CreateGraphics()
@@ -342,17 +341,17 @@ Partial Public Class ReportEditor
         ' Page_CollectionChanged or Page_PropertyChanged. The report must hold at least one page,
         ' and that page must be an ObservableCollection(Of IReportItem), or the CType throws.
         AddHandler CType(Me.printer.Report(0), ObservableCollection(Of IReportItem)).CollectionChanged, AddressOf Page_CollectionChanged
-        AddHandler Me.printer.Report(0).PropertyChanged, AddressOf Page_PropertyChanged
+        AddHandler CType(Me.printer.Report(0), INotifyPropertyChanged).PropertyChanged, AddressOf Page_PropertyChanged
         AddHandler ReportPageBrowser1.PropertyChanged, AddressOf ReportPageBrowser_PropertyChanged
         Me.report_editor.DisplayScale = 1
         Me.report_editor.Location = New Point(10, 10)
         AddHandler Me.printer.PropertyChanged, AddressOf ReportPrintDocument_PropertyChanged
         AddHandler Me.report_editor.PropertyChanged, AddressOf OnPageEditorPropertyChanged
-        AddHandler Me.report_editor.Resize, AddressOf pageEditor_Resize
+        AddHandler Me.report_editor.Resize, AddressOf client_panel_scroll
         ' This runs before the report-level handlers below are attached.
         UpdateEditorState()
         AddHandler CType(Me.printer.Report, ObservableCollection(Of ReportPage)).CollectionChanged, AddressOf Report_CollectionChanged
-        AddHandler Me.printer.Report.PropertyChanged, AddressOf Report_PropertyChanged
+        AddHandler CType(Me.printer.Report, INotifyPropertyChanged).PropertyChanged, AddressOf Report_PropertyChanged
     End Sub
 
     ''' <summary>
@@ -429,9 +428,8 @@ Partial Public Class ReportEditor
     End Sub
 
     Private Sub Page_CollectionChanged(sender As Object, e As EventArgs)
-        ' Any change to the first page's items marks the report dirty. Nothing here clears the
-        ' flag.
-        mIsDirty = True
+        ' Any change to the first page's items marks the report changed; saving clears it.
+        m_report_changed = True
         Me.btn_save.Enabled = True
     End Sub
 
@@ -441,6 +439,53 @@ Partial Public Class ReportEditor
         If e.PropertyName = "IsDirty" Then
             UpdateEditorState()
         End If
+    End Sub
+
+#End Region
+
+#Region "Report and page browser changes"
+
+    ''' <summary>The page picked in the page browser is the one the page editor shows.</summary>
+    Private Sub ReportPageBrowser_PropertyChanged(sender As Object, e As PropertyChangedEventArgs)
+        If e.PropertyName = NameOf(ReportPageBrowser.SelectedPage) AndAlso ReportPageBrowser1.SelectedPage IsNot Nothing Then
+            report_editor.Page = ReportPageBrowser1.SelectedPage
+            UpdateEditorState()
+        End If
+    End Sub
+
+    ''' <summary>The document's paper, orientation or context changed: the page is laid out again.</summary>
+    Private Sub ReportPrintDocument_PropertyChanged(sender As Object, e As PropertyChangedEventArgs)
+        report_editor.Invalidate()
+        client_panel_scroll(Me, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Pages added, removed or moved change the report.</summary>
+    Private Sub Report_CollectionChanged(sender As Object, e As EventArgs)
+        m_report_changed = True
+        UpdateEditorState()
+    End Sub
+
+    Private Sub Report_PropertyChanged(sender As Object, e As PropertyChangedEventArgs)
+        m_report_changed = True
+        UpdateEditorState()
+    End Sub
+
+    ''' <summary>An item edited in the property grid changes the report and is drawn again.</summary>
+    Private Sub ReportItem_PropertyChanged(sender As Object, e As PropertyChangedEventArgs)
+        m_report_changed = True
+        report_editor.Invalidate()
+        UpdateEditorState()
+    End Sub
+
+    ''' <summary>
+    ''' Save follows the report's changes, and the page moves follow the selected page's place in
+    ''' the report.
+    ''' </summary>
+    Private Sub UpdateEditorState()
+        btn_save.Enabled = m_report_changed
+        Dim index As Integer = If(printer Is Nothing OrElse ReportPageBrowser1.SelectedPage Is Nothing, -1, printer.Report.IndexOf(ReportPageBrowser1.SelectedPage))
+        btn_page_up.Enabled = index > 0
+        btn_page_down.Enabled = index >= 0 AndAlso index < printer.Report.Count - 1
     End Sub
 
 #End Region

@@ -177,10 +177,10 @@ Partial Public Class ReportEditor
 
         Me.PropertyGrid1.Refresh()
 
-        Me.setPageActions()
+        Me.UpdateEditorState()
 
 
-        Me.setPrinterControls()
+        Me.sync_printer_controls()
 
         Me.setReportEditButtons()
         Me.setReportExportButtons()
@@ -533,7 +533,7 @@ Partial Public Class ReportEditor
 #Region " Item Insertion Actions "
 
     Private Sub insert_image(ByVal a As Object, ByVal b As EventArgs)
-        Me.report_editor.InsertionType = GetType(ImageItem)
+        Me.report_editor.InsertionType = GetType(ImageReportItem)
     End Sub
 
     Private Sub insert_text_area(ByVal a As Object, ByVal b As EventArgs) Handles mi_item_text.Click
@@ -541,7 +541,7 @@ Partial Public Class ReportEditor
     End Sub
 
     Private Sub insert_picture_text(ByVal a As Object, ByVal b As EventArgs) Handles mi_item_image.Click
-        Me.report_editor.InsertionType = GetType(ImageItem)
+        Me.report_editor.InsertionType = GetType(ImageReportItem)
     End Sub
 
 #End Region

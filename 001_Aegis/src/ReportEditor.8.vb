@@ -9,123 +9,122 @@ Partial Public Class ReportEditor
     ''' The menu handlers choose which item type this page editor inserts next. The Update methods
     ''' read its current selection, and most of them exit when it is Nothing.
     ''' </summary>
-    Private pmo As ReportPageEditor
 
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_item_incl_ring_block_model_evaluation_click(sender As Object, e As EventArgs) Handles mi_ring_table.Click
 #Enable Warning IDE1006 ' Benennungsstile
-        pmo.InsertionType = GetType(Geometry.ItemInclRingBlockModelEvaluation)
+        report_editor.InsertionType = GetType(RingTableItem)
         ' The ring table resets the parameter to 0. The other menu entries set only the type and
         ' leave InsertionParameter at the last value assigned.
-        pmo.InsertionParameter = 0
+        report_editor.InsertionParameter = 0
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_item_incl_ring_contour_lines_click(sender As Object, e As EventArgs) Handles mi_ring_view.Click
 #Enable Warning IDE1006 ' Benennungsstile
-        pmo.InsertionType = GetType(RingViewItem)
+        report_editor.InsertionType = GetType(RingViewItem)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_item_blast_long_legend_click(sender As Object, e As EventArgs)
 #Enable Warning IDE1006 ' Benennungsstile
-        pmo.InsertionType = GetType(Geometry.ItemInclRingProperties)
+        report_editor.InsertionType = GetType(Geometry.ItemInclRingProperties)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_item_ring_properties_click(sender As Object, e As EventArgs) Handles mi_ring_properties.Click
 #Enable Warning IDE1006 ' Benennungsstile
-        pmo.InsertionType = GetType(Geometry.ItemInclRingProperties2)
+        report_editor.InsertionType = GetType(Geometry.ItemInclRingProperties2)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_item_ring_block_model_evaluation2_click(sender As Object, e As EventArgs) Handles mi_ring_block_model_evaluation_results.Click
 #Enable Warning IDE1006 ' Benennungsstile
-        pmo.InsertionType = GetType(Geometry.ItemInclRingBlockModelEvaluation2)
+        report_editor.InsertionType = GetType(BlockModelEvaluationResultsTableItem)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_item_stope_long_section_click(sender As Object, e As EventArgs) Handles mi_ringset_long_section_view.Click
 #Enable Warning IDE1006 ' Benennungsstile
-        pmo.InsertionType = GetType(Geometry.ItemInclStopeLongSection)
+        report_editor.InsertionType = GetType(LongSectionView)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_item_stopePlanView_click(sender As Object, e As EventArgs) Handles mi_ringset_planview.Click
 #Enable Warning IDE1006 ' Benennungsstile
-        pmo.InsertionType = GetType(ItemInclStopePlanView)
+        report_editor.InsertionType = GetType(PlanViewItem)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_blastPlanView_click(sender As Object, e As EventArgs) Handles mi_blastPlanView.Click
 #Enable Warning IDE1006 ' Benennungsstile
-        pmo.InsertionType = GetType(BlastPlanViewItem)
+        report_editor.InsertionType = GetType(BlastPlanViewItem)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_item_arrow_click(sender As Object, e As EventArgs) Handles mi_item_arrow.Click
 #Enable Warning IDE1006 ' Benennungsstile
-        pmo.InsertionType = GetType(ArrowItem)
+        report_editor.InsertionType = GetType(ArrowItem)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_item_scenario_spot_report_click(sender As Object, e As EventArgs)
 #Enable Warning IDE1006 ' Benennungsstile
-        pmo.InsertionType = GetType(ItemWithDocumentParameter)
+        report_editor.InsertionType = GetType(ItemWithDocumentParameter)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_item_imageItem_click(sender As Object, e As EventArgs)
 #Enable Warning IDE1006 ' Benennungsstile
-        pmo.InsertionType = GetType(ImageItem)
+        report_editor.InsertionType = GetType(ImageReportItem)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_blast_properties_click(sender As Object, e As EventArgs) Handles mi_blast_properties.Click
 #Enable Warning IDE1006 ' Benennungsstile
-        pmo.InsertionType = GetType(ItemInclBlastProperties)
+        report_editor.InsertionType = GetType(BlastPropertiesItem)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_item_blast_long_table_click(sender As Object, e As EventArgs)
 #Enable Warning IDE1006 ' Benennungsstile
-        pmo.InsertionType = GetType(ItemInclBlastLongTable)
+        report_editor.InsertionType = GetType(BlastSummaryTableItem)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_item_blast_note_click(sender As Object, e As EventArgs)
 #Enable Warning IDE1006 ' Benennungsstile
-        pmo.InsertionType = GetType(RectangleItem)
+        report_editor.InsertionType = GetType(RectangleItem)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_item_scenario_project_table_click(sender As Object, e As EventArgs)
 #Enable Warning IDE1006 ' Benennungsstile
-        pmo.InsertionType = GetType(ItemInclProjectProperties)
+        report_editor.InsertionType = GetType(ProjectTableItem)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_slot_table_click(sender As Object, e As EventArgs) Handles mi_slot_table.Click
 #Enable Warning IDE1006 ' Benennungsstile
-        pmo.InsertionType = GetType(SlotTableViewItem)
+        report_editor.InsertionType = GetType(SlotTableItem)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_scenario_properties_click(sender As Object, e As EventArgs) Handles mi_scenario_properties.Click
 #Enable Warning IDE1006 ' Benennungsstile
-        pmo.InsertionType = GetType(ItemInclBlastProperties1)
+        report_editor.InsertionType = GetType(ScenarioPropertiesItem)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_project_table_click(sender As Object, e As EventArgs) Handles mi_project_table.Click
 #Enable Warning IDE1006 ' Benennungsstile
-        pmo.InsertionType = GetType(ProjectTableViewItem)
+        report_editor.InsertionType = GetType(ProjectTableItem)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_scenario_ringset_summary_click(sender As Object, e As EventArgs) Handles mi_scenario_ringset_summary.Click
 #Enable Warning IDE1006 ' Benennungsstile
-        pmo.InsertionType = GetType(ScenarioRingSetSummaryItem)
+        report_editor.InsertionType = GetType(RingSetSummaryTableItem)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
@@ -134,13 +133,13 @@ Partial Public Class ReportEditor
     ''' </summary>
     Private Sub pmo_MenuItem1_Click(sender As Object, e As EventArgs) Handles MenuItem1.Click
 #Enable Warning IDE1006 ' Benennungsstile
-        pmo.InsertionType = GetType(DispersantScheduleTableViewItem)
+        report_editor.InsertionType = GetType(DispersantScheduleTableViewItem)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_ring_diameter_click(sender As Object, e As EventArgs) Handles mi_ring_diameter.Click
 #Enable Warning IDE1006 ' Benennungsstile
-        pmo.InsertionType = GetType(RingDiameterItem)
+        report_editor.InsertionType = GetType(DiameterTableItem)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
@@ -148,8 +147,8 @@ Partial Public Class ReportEditor
 #Enable Warning IDE1006 ' Benennungsstile
         ' The explosive ring detail uses parameter 5. The value remains in place for later entries
         ' that do not assign a parameter.
-        pmo.InsertionParameter = 5
-        pmo.InsertionType = GetType(ExplosiveRingDetailItem)
+        report_editor.InsertionParameter = 5
+        report_editor.InsertionType = GetType(ExplosiveTable2)
     End Sub
 
     Private Sub UpdateCadView_pan()
@@ -157,17 +156,16 @@ Partial Public Class ReportEditor
 
         ' Panning is offered only when exactly one item is selected and that item is a CAD view.
         ' Any other selection leaves the button unchecked and disabled.
-        If Me.pmo Is Nothing OrElse Me.pmo.SelectedItemsCollection.Count <> 1 OrElse Not TypeOf (Me.pmo.SelectedItemsCollection.First) Is CadViewItem Then
+        If Me.report_editor Is Nothing OrElse Me.report_editor.SelectedItemsCollection.Count <> 1 OrElse Not TypeOf (Me.report_editor.SelectedItemsCollection.First) Is CadViewItem Then
             Me.btn_cad_view_pan.Checked = False
             Me.btn_cad_view_pan.Enabled = False
 
             Exit Sub
         End If
 
-        ringview = TryCast(Me.pmo.SelectedItemsCollection.First, CadViewItem)
+        ringview = TryCast(Me.report_editor.SelectedItemsCollection.First, CadViewItem)
 
-        ' This is an exact type comparison, so types derived from RingViewItem or SwellViewItem
-        ' skip these checks.
+        ' A ring view (exactly) or any stope view decides by its own centring.
         If ringview.GetType = GetType(RingViewItem) Then
 
             ' While the ring view is centered on its ring, panning is unavailable.
@@ -178,9 +176,9 @@ Partial Public Class ReportEditor
                 Exit Sub
             End If
 
-        ElseIf ringview.GetType = GetType(SwellViewItem) Then
+        ElseIf TypeOf ringview Is AbstractStopeViewItem Then
 
-            ' While the swell view centers automatically, panning is unavailable.
+            ' While the stope view centers automatically, panning is unavailable.
             If DirectCast(ringview, AbstractStopeViewItem).AutomaticCenter Then
                 Me.btn_cad_view_pan.Checked = False
                 Me.btn_cad_view_pan.Enabled = False
@@ -190,22 +188,22 @@ Partial Public Class ReportEditor
         End If
 
         ' The button mirrors the view's own panning flag.
-        Me.btn_cad_view_pan.Checked = DirectCast(Me.pmo.SelectedItemsCollection.First, CadViewItem).EnablePanning
+        Me.btn_cad_view_pan.Checked = DirectCast(Me.report_editor.SelectedItemsCollection.First, CadViewItem).EnablePanning
         Me.btn_cad_view_pan.Enabled = True
     End Sub
 
     Private Sub UpdateCadView_zoom()
         Dim myDRV As IEnumerable(Of IReportItem)
 
-        If Me.pmo Is Nothing Then
+        If Me.report_editor Is Nothing Then
             Exit Sub
         End If
 
-        If Me.pmo.SelectedItems.Count = 0 Then
+        If Me.report_editor.SelectedItems.Count = 0 Then
             Exit Sub
         End If
 
-        myDRV = Me.pmo.SelectedItemsCollection.Where(Function(x As IReportItem) TypeOf x Is CadViewItem)
+        myDRV = Me.report_editor.SelectedItemsCollection.Where(Function(x As IReportItem) TypeOf x Is CadViewItem)
 
         If myDRV.Count = 0 Then
             Exit Sub
@@ -219,15 +217,15 @@ Partial Public Class ReportEditor
     Private Sub UpdateSlotView()
         Dim myDRV As IEnumerable(Of IReportItem)
 
-        If Me.pmo Is Nothing Then
+        If Me.report_editor Is Nothing Then
             Exit Sub
         End If
 
-        If Me.pmo.SelectedItems.Count = 0 Then
+        If Me.report_editor.SelectedItems.Count = 0 Then
             Exit Sub
         End If
 
-        myDRV = Me.pmo.SelectedItemsCollection.Where(Function(x As IReportItem) TypeOf x Is SlotViewItem)
+        myDRV = Me.report_editor.SelectedItemsCollection.Where(Function(x As IReportItem) TypeOf x Is SlotViewItem)
 
         If myDRV.Count = 0 Then
             Exit Sub
@@ -244,11 +242,11 @@ Partial Public Class ReportEditor
         Dim mySelectedView As CadViewItem
         Dim myRatio As Single
 
-        If Me.pmo Is Nothing OrElse Me.pmo.SelectedItems.Count = 0 Then
+        If Me.report_editor Is Nothing OrElse Me.report_editor.SelectedItems.Count = 0 Then
             Exit Sub
         End If
 
-        myDRV = Me.pmo.SelectedItemsCollection.Where(Function(x As IReportItem) TypeOf x Is CadViewItem)
+        myDRV = Me.report_editor.SelectedItemsCollection.Where(Function(x As IReportItem) TypeOf x Is CadViewItem)
 
         If myDRV.Count = 0 Then
             Exit Sub
@@ -296,7 +294,7 @@ Partial Public Class ReportEditor
         ' The numeric scale is shown only when every selected CAD view has the same viewport
         ' ratio. Otherwise the alternative text is shown.
         Me.lbl_cad_view_scale.Text = If(mySameRatioDRV.Count = myDRV.Count,
-            String.Format(My.Resources.UI_Strings.str_Drawing_Scale, New ZaltaLor.Common.Math.Rounding(ZaltaLor.Common.Math.Rounding.RoundingOptions.Round, 1.0).RoundToString(myRatio)),
+            String.Format(My.Resources.UI_Strings.str_Drawing_Scale, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.Round, 1.0).RoundToString(myRatio)),
             My.Resources.UI_Strings.str_Drawing_Scale2)
 
         ' The slider only affects views with a fixed scale, so it is hidden when all selected
@@ -307,12 +305,12 @@ Partial Public Class ReportEditor
     Private Sub UpdateLayoutGrid()
         ' The button is checked whenever any slot view is selected, independent of that view's
         ' grid setting. The settings entry needs exactly one slot view.
-        Me.btn_slot_grid.Checked = Me.pmo.SelectedItemsCollection.Where(Function(x As IReportItem) TypeOf x Is SlotViewItem).Count > 0
-        Me.mi_slot_grid_settings.Enabled = Me.pmo.SelectedItemsCollection.Where(Function(x As IReportItem) (TypeOf x Is SlotViewItem)).Count = 1
+        Me.btn_slot_grid.Checked = Me.report_editor.SelectedItemsCollection.Where(Function(x As IReportItem) TypeOf x Is SlotViewItem).Count > 0
+        Me.mi_slot_grid_settings.Enabled = Me.report_editor.SelectedItemsCollection.Where(Function(x As IReportItem) (TypeOf x Is SlotViewItem)).Count = 1
     End Sub
 
     Private Sub UpdateRingLayoutGrid()
-        Me.btn_ring_view_grid.Checked = Me.pmo.SelectedItemsCollection.Where(
+        Me.btn_ring_view_grid.Checked = Me.report_editor.SelectedItemsCollection.Where(
             Function(s As IReportItem)
                 ' The button is checked if at least one selected plan, blast plan or ring view
                 ' shows grid lines.
@@ -329,15 +327,15 @@ Partial Public Class ReportEditor
         Dim mySelectedView As SlotViewItem
         Dim myRatio As Single
 
-        If Me.pmo Is Nothing Then
+        If Me.report_editor Is Nothing Then
             Exit Sub
         End If
 
-        If Me.pmo.SelectedItems.Count = 0 Then
+        If Me.report_editor.SelectedItems.Count = 0 Then
             Exit Sub
         End If
 
-        myDRV = Me.pmo.SelectedItemsCollection.Where(Function(x As IReportItem) TypeOf x Is SlotViewItem)
+        myDRV = Me.report_editor.SelectedItemsCollection.Where(Function(x As IReportItem) TypeOf x Is SlotViewItem)
 
         If myDRV.Count = 0 Then
             Exit Sub
@@ -372,7 +370,7 @@ Partial Public Class ReportEditor
         Me.slider_slot_view.Value = CInt(myRatio * 1000)
 
         Me.lbl_slot_view_scale.Text = If(mySameRatioDRV.Count = myDRV.Count,
-            String.Format(My.Resources.UI_Strings.str_Drawing_Scale, New ZaltaLor.Common.Math.Rounding(ZaltaLor.Common.Math.Rounding.RoundingOptions.Round, 1.0).RoundToString(myRatio)),
+            String.Format(My.Resources.UI_Strings.str_Drawing_Scale, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.Round, 1.0).RoundToString(myRatio)),
             My.Resources.UI_Strings.str_Drawing_Scale2)
 
         ' The slider is shown only if at least one selected slot view has a fixed scale.
@@ -388,13 +386,13 @@ Partial Public Class ReportEditor
         ' receives the new state.
         Me.btn_cad_view_pan.Checked = Not Me.btn_cad_view_pan.Checked
 
-        If Me.pmo Is Nothing OrElse Me.pmo.SelectedItems.Count = 0 Then
+        If Me.report_editor Is Nothing OrElse Me.report_editor.SelectedItems.Count = 0 Then
             Exit Sub
         End If
 
         ' Only the first selected item is changed. If that item is not a CAD view, nothing is
         ' applied.
-        mySelectedStopeView = TryCast(Me.pmo.SelectedItems(0), CadViewItem)
+        mySelectedStopeView = TryCast(Me.report_editor.SelectedItems(0), CadViewItem)
 
         If mySelectedStopeView Is Nothing Then
             Exit Sub
@@ -403,16 +401,16 @@ Partial Public Class ReportEditor
         mySelectedStopeView.EnablePanning = Me.btn_cad_view_pan.Checked
 
         ' Redraw so the page reflects the changed panning state.
-        Me.pmo.Invalidate()
+        Me.report_editor.Invalidate()
     End Sub
 
     Private Sub slider_cad_view_ValueChanged(sender As Object, e As EventArgs) Handles slider_cad_view.ValueChanged
 
-        If Me.pmo Is Nothing Then
+        If Me.report_editor Is Nothing Then
             Exit Sub
         End If
 
-        If Me.pmo.SelectedItems.Count = 0 Then
+        If Me.report_editor.SelectedItems.Count = 0 Then
             Exit Sub
         End If
 
@@ -420,7 +418,7 @@ Partial Public Class ReportEditor
         ' a ratio of 2.5.
         Dim myValue As Single = Me.slider_cad_view.Value / 1000.0F
 
-        Dim selStopeViews As IEnumerable(Of IReportItem) = Me.pmo.SelectedItemsCollection.Where(Function(x As IReportItem) TypeOf x Is CadViewItem)
+        Dim selStopeViews As IEnumerable(Of IReportItem) = Me.report_editor.SelectedItemsCollection.Where(Function(x As IReportItem) TypeOf x Is CadViewItem)
 
         For Each reportItem As IReportItem In selStopeViews
             Dim item As CadViewItem = TryCast(reportItem, CadViewItem)

@@ -71,27 +71,27 @@ Partial Public Class ReportEditor
     End Sub
 
     Private Sub mi_ringset_technical_data_Click(sender As Object, e As EventArgs)
-        report_editor.InsertionType = GetType(TechnicalDataItem)
+        report_editor.InsertionType = GetType(RingSetPropertiesItem)
     End Sub
 
     Private Sub mi_ring_azimuth_Click(sender As Object, e As EventArgs) Handles mi_ring_azimuth.Click
-        report_editor.InsertionType = GetType(AzimuthItem)
+        report_editor.InsertionType = GetType(AzimuthDisplayReportItem)
     End Sub
 
     Private Sub mi_project_legend_Click(sender As Object, e As EventArgs) Handles mi_project_legend.Click
-        report_editor.InsertionType = GetType(LegendItem)
+        report_editor.InsertionType = GetType(LegendTableItem)
     End Sub
 
     Private Sub mi_project_comparison_Click(sender As Object, e As EventArgs) Handles mi_project_comparison.Click
-        report_editor.InsertionType = GetType(ComparisonItem)
+        report_editor.InsertionType = GetType(ComparisonTableItem)
     End Sub
 
     Private Sub mi_ringset_length_diameter_Click(sender As Object, e As EventArgs) Handles mi_ringset_length_diameter.Click
-        report_editor.InsertionType = GetType(LengthDiameterItem)
+        report_editor.InsertionType = GetType(DiameterTableItem)
     End Sub
 
     Private Sub mi_project_reference_line_Click(sender As Object, e As EventArgs) Handles mi_project_reference_line.Click
-        report_editor.InsertionType = GetType(ReferenceLineItem)
+        report_editor.InsertionType = GetType(ReferenceLineInfoTable)
         ' The insertion parameter tells the reference line which report level it belongs to, from
         ' 1 for project to 4 for blast, and 5 for any other type.
         Select Case printer.Report.Type

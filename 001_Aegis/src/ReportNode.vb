@@ -91,7 +91,7 @@ Public Class ReportNode
 
     Public Overrides ReadOnly Property Status As AbstractProjectTreeNode.StatusTypes
         Get
-            Return AbstractProjectTreeNode.StatusTypes.NoStatus
+            Return AbstractProjectTreeNode.StatusTypes.OkStatus
         End Get
     End Property
 

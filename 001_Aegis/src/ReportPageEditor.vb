@@ -28,6 +28,24 @@ Public Class ReportPageEditor
     Private _selection As List(Of Tuple(Of IReportItem, Rectangle, PointF()))
     Private _selectionRectangle As RectangleF
     Private _newLinearItem As ILinearReportItem
+
+    ''' <summary>
+    ''' The editor of the document's pages (the first page shown at full scale), sized to the page
+    ''' and following the document's paper changes; its context menu is built on the given bar.
+    ''' </summary>
+    Public Sub New(document As ReportPrintDocument, globalSettings As GlobalSettings, contextMenuBar As DevComponents.DotNetBar.ContextMenuBar)
+        InitializeComponent()
+        SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.UserPaint Or ControlStyles.Selectable, True)
+        _printDocument = document
+        _globalSettings = globalSettings
+        _contextMenuBar = contextMenuBar
+        _selection = New List(Of Tuple(Of IReportItem, Rectangle, PointF()))
+        _displayScale = 1
+        _page = document.Report(0)
+        AddHandler _page.ContentsChanged, AddressOf page_ContentsChanged
+        AddHandler _printDocument.PropertyChanged, AddressOf printDocument_PropertyChanged
+        Size = New Size(_printDocument.PageSize.Width, _printDocument.PageSize.Height)
+    End Sub
     Private _draggedPointIndex As Integer
 
     Public Event SaveImageToGallery(ByVal sender As Object, ByVal e As EventArgs)

@@ -95,7 +95,7 @@ Public Class PerReferenceLineInfoTableHeader
 			Case TableField.SegmentLength
 				outputValue = convert(Point3.distanceBetween(CType(ringSet.ReferenceLine, PiecewiseLinearPath3).points(segment), CType(ringSet.ReferenceLine, PiecewiseLinearPath3).points(segment + 1)), projectIsBaseUnits)
 			Case TableField.SegmentAzimuth
-				Dim segmentDirection As Point3 = CType(ringSet.ReferenceLine, PiecewiseLinearPath3).points(segment) - CType(ringSet.ReferenceLine, PiecewiseLinearPath3).points(segment + 1)
+				Dim segmentDirection As Vector3 = CType(ringSet.ReferenceLine, PiecewiseLinearPath3).points(segment) - CType(ringSet.ReferenceLine, PiecewiseLinearPath3).points(segment + 1)
 				' segmentDirection runs from end to start, so adding π turns it 180° to face
 				' start-to-end, and the result is converted from radians to degrees. Mod binds
 				' looser than * and /, so it wraps the whole degree value. For example, if
@@ -287,6 +287,16 @@ End Class
 ''' </summary>
 Public Class ReferenceLineInfoTable
 	Inherits CustomTableWithTotalsItem
+
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
 
 	Private _context As IReportItem.ItemContext
 	Private Const contextPropertyIdentifier As String = "Context"

@@ -8,6 +8,16 @@ Imports Aegis.My.Resources
 
 Public Class RingContext_AllCostItemsTable
     Inherits GenericSortableTableItem(Of RingAllCostTableHeader.TableField)
+
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
     Public Const PI_CURRENCY_SYMBOL As String = "CurrencySymbol"
 
     Private _displayedUnit As CostModelTableItemHelper.DisplayedUnitType
@@ -198,7 +208,7 @@ Public Class RingContext_AllCostItemsTable
         'Call the base class implementation (GenericTableItem.readFromStream()), 
         'which takes care of all the common attributes (title, width, height, 
         'borders, etc.):
-        If ReadParentFromStream(inputStream, GetType(GenericTableItem)) = 3 Then
+        If ReadParentFromStream(inputStream, GetType(RingAllCostTableHeader)) = 3 Then
             'Version 3 stored the table information directly in GenericTableItem:
             ReadOldGenericTableItem(inputStream)
         End If

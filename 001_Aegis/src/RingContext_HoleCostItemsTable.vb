@@ -3,6 +3,16 @@ Imports UUBase.Common.DataStructures
 Public Class RingContext_HoleCostItemsTable
     Inherits GenericSortableTableItem(Of RingHoleCostTableHeader.TableField)
 
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
     ''' <summary>
     ''' The key must equal the CurrencySymbol property name.
     ''' </summary>
@@ -222,7 +232,7 @@ Public ReadOnly Property Columns() As ObservableCollectionWithElementPropertyCha
     ''' followed by child data when the flag is true. Keep this in step with writeToStream.
     ''' </summary>
     Public Overrides Sub ReadFromStream(inputStream As System.IO.Stream)
-        If Me.ReadParentFromStream(inputStream, GetType(System.Int32)) = 3 Then
+        If Me.ReadParentFromStream(inputStream, GetType(RingHoleCostTableHeader)) = 3 Then
             ReadOldGenericTableItem(inputStream)
         End If
 

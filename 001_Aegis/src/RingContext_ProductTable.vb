@@ -5,6 +5,22 @@ Imports calmeZo.Utilities.Serialization.Binary
 
 Public Class RingContext_ProductTable
     Inherits GenericSortableTableItem(Of RingProductCostTableHeader.TableField)
+
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
+    ''' <summary>The table of one product's costs (the report editor inserts it with the product's number: 1 primers, 2 detonators, 3 explosives).</summary>
+    Public Sub New(product As Integer)
+        Me.New()
+        Me.Product = CType(product, CostModelTableItemHelper.ProductType)
+    End Sub
     Public Const PI_CURRENCY_SYMBOL As String = "CurrencySymbol"
     Private _productType As CostModelTableItemHelper.ProductType
     Public Const PI_PRODUCT_TYPE As String = "Product"
@@ -57,7 +73,7 @@ Public Class RingContext_ProductTable
 
         'syncronize string values with units
         If DisplayedUnits <> CostModelTableItemHelper.DisplayedUnitType.Relative Then
-            s = CostModelTableItemHelper.SetScenarioCostItemsUnits(s, (DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.SI OrElse (DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.Project AndAlso _project.Metric = True)))
+            s = CostModelTableItemHelper.SetScenarioCostItemsUnits(s, (DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.Metric OrElse (DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.Project AndAlso _project.Metric = True)))
         End If
 
         For Each SCI As ScenarioCostItem In s
@@ -168,7 +184,7 @@ Public Class RingContext_ProductTable
 #Region "File IO"
 
     Public Overrides Sub ReadFromStream(inputStream As IO.Stream)
-        Dim parentVersion As Integer = ReadParentFromStream(inputStream, GetType(GridTable))
+        Dim parentVersion As Integer = ReadParentFromStream(inputStream, GetType(RingProductCostTableHeader))
         ' Parent version 3 marks the old layout, where the generic table data sits inline in the
         ' file and must be read before this class's own fields.
         If parentVersion = 3 Then

@@ -25,7 +25,7 @@ Public Class RingSetPropertiesItem
     End Sub
 
     <ComponentModel.Editor(GetType(PerRingSetTableHeader.CollectionEditor), GetType(System.Drawing.Design.UITypeEditor))>
-    Public ReadOnly Property Rows() As Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of TableHeader)
+    Public ReadOnly Property Rows() As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of TableHeader)
         Get
             Return _headers
         End Get
@@ -34,7 +34,7 @@ Public Class RingSetPropertiesItem
     Public Overrides Sub LaunchEditor()
         ' The editor is looked up for the PerRingSetTableHeader collection type, not the
         ' TableHeader type of Rows. It edits _headers in place.
-        Dim editor As System.Drawing.Design.UITypeEditor = ComponentModel.TypeDescriptor.GetEditor(GetType(Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of PerRingSetTableHeader)), GetType(System.Drawing.Design.UITypeEditor))
+        Dim editor As System.Drawing.Design.UITypeEditor = ComponentModel.TypeDescriptor.GetEditor(GetType(UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of PerRingSetTableHeader)), GetType(System.Drawing.Design.UITypeEditor))
         Dim provider As New RuntimeServiceProvider
         editor.EditValue(provider, provider, _headers)
     End Sub

@@ -11,6 +11,10 @@ Imports calmeZo.Utilities.Serialization.Binary
 Public Class RingsetContext_AllCostItemsTable
     Inherits GenericSortableTableItem(Of RingsetAllCostTableHeader.TableField)
 
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
     Public Const PI_CURRENCY_SYMBOL As String = "CurrencySymbol"
     Private _displayedUnit As CostModelTableItemHelper.DisplayedUnitType
     Public Const PI_DISPLAYED_UNIT As String = "DisplayedUnits"
@@ -203,7 +207,7 @@ Public Class RingsetContext_AllCostItemsTable
         ' The parent block reports its stored version; version 3 means an old generic table block
         ' follows and must be consumed here, before this item's own fields, to mirror the order
         ' used by writeToStream.
-        Select Case ReadParentFromStream(inputStream, GetType(RingSetTableItem))
+        Select Case ReadParentFromStream(inputStream, GetType(RingsetAllCostTableHeader))
             Case 3
                 ReadOldGenericTableItem(inputStream)
         End Select

@@ -7,6 +7,10 @@ Imports calmeZo.Utilities.Serialization.Binary
 Partial Public Class RingsetContext_ProductTable
     Inherits GenericSortableTableItem(Of RingsetProductCostTableHeader.TableField)
 
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
     Protected Overrides Function GetHeader() As String()
         Dim header(_headers.Count - 1) As String
         For i = 0 To _headers.Count - 1
@@ -53,7 +57,7 @@ Partial Public Class RingsetContext_ProductTable
         ' Relative units keep the values as stored; SI converts to metric, and Project follows the
         ' project's metric setting.
         If DisplayedUnits <> CostModelTableItemHelper.DisplayedUnitType.Relative Then
-            scenario_costitems = CostModelTableItemHelper.SetScenarioCostItemsUnits(scenario_costitems, DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.SI OrElse (DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.Project AndAlso _project.Metric))
+            scenario_costitems = CostModelTableItemHelper.SetScenarioCostItemsUnits(scenario_costitems, DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.Metric OrElse (DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.Project AndAlso _project.Metric))
         End If
         For Each scenarioCostItem As ScenarioCostItem In scenario_costitems
             Dim currentrow(_headers.Count - 1) As String
@@ -177,7 +181,7 @@ Partial Public Class RingsetContext_ProductTable
     ''' a flag followed by child data.
     ''' </summary>
     Public Overrides Sub ReadFromStream(ByVal inputStream As IO.Stream)
-        If ReadParentFromStream(inputStream, GetType(RingsetContext_ProductTable)) = GenericTableItem.CustomTableVersion.CustomTableVersion_Fourth Then
+        If ReadParentFromStream(inputStream, GetType(RingsetProductCostTableHeader)) = 3 Then
             ReadOldGenericTableItem(inputStream)
         End If
         Dim binaryReader = New IO.BinaryReader(inputStream)
@@ -195,7 +199,7 @@ Partial Public Class RingsetContext_ProductTable
 
     Public Overrides Sub writeToStream(ByVal outputStream As IO.Stream, ByVal saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
         WriteParentToStream(outputStream, saveAsReleaseVersion)
-        If GetCustomTableVersionBasedOnDesiredRelease(saveAsReleaseVersion) = GenericTableItem.CustomTableVersion.CustomTableVersion_Fourth Then
+        If GetCustomTableVersionBasedOnDesiredRelease(saveAsReleaseVersion) = 3 Then
             WriteOldGenericTableItem(outputStream, saveAsReleaseVersion)
         End If
         Dim binaryWriter = New IO.BinaryWriter(outputStream)

@@ -9,6 +9,10 @@ Imports System.Drawing.Design
 Partial Public Class RingsetContext_RingCostItemsTable
     Inherits GenericSortableTableItem(Of RingsetRingCostTableHeader.TableField)
 
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
 #Region "Properties"
 
     'FIXED: LZM-N3WHSE needs to be TableField of currency symbols so that they can be Readonly
@@ -248,7 +252,7 @@ Partial Public Class RingsetContext_RingCostItemsTable
     ''' </summary>
     Public Overrides Sub ReadFromStream(ByVal inputStream As System.IO.Stream)
         'get the TableItem header and call base class to do the read
-        If ReadParentFromStream(inputStream, GetType(GenericScenarioContextTable(Of ScenarioCostItem))) = 3 Then
+        If ReadParentFromStream(inputStream, GetType(RingsetRingCostTableHeader)) = 3 Then
             'must read/toss old header
             ReadOldGenericTableItem(inputStream)
         End If

@@ -3,8 +3,6 @@ Imports calmeZo.GlobalResources
 Partial Public Class RingsetLongSectionViewDisplaySettingsSection
     Inherits AbstractTreeBasedOptionsSection
 
-    Private _controller As LongSectionViewSettingsSectionController
-
   ''' <summary>
   ''' node_overlays is this node's child in the designer, so returning the root brings it along.
   ''' </summary>

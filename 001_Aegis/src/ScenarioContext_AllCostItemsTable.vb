@@ -28,7 +28,7 @@ Public Class ScenarioContext_AllCostItemsTable : Inherits GenericSortableTableIt
 
     Protected Overrides Function GetHeader() As String()
         Dim headers(_headers.Count - 1) As String
-        For index = 0 To _headers.Count - 1
+        For index As Integer = 0 To _headers.Count - 1
             Dim header = DirectCast(_headers(index), ScenarioAllCostTableHeader)
             Dim headerText As String = header.getHeader(_project.Metric)
             ' Only the unit cost and total columns get the currency symbol in their header

@@ -545,6 +545,7 @@ Public Class ScenarioCostsSuperGrid
                 Return
             Else
                 SelectedCost = value
+                CurrencyFormatterUnsigned = New CurrencyFormatter(If(value?.AppliedCostModel?.CurrencySymbol, String.Empty))
                 SetupDatasource()
             End If
         End Set

@@ -42,7 +42,7 @@ Public Class ScenarioPropertiesItem
     End Property
 
     <ComponentModel.Editor(GetType(PerScenarioTableHeader.CollectionEditor), GetType(System.Drawing.Design.UITypeEditor))>
-    Public ReadOnly Property Rows() As Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of TableHeader)
+    Public ReadOnly Property Rows() As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of TableHeader)
         Get
             Return _headers
         End Get
@@ -51,7 +51,7 @@ Public Class ScenarioPropertiesItem
     Public Overrides Sub LaunchEditor()
         ' The editor is looked up for the PerScenarioTableHeader collection type and edits
         ' _headers in place.
-        Dim editor As System.Drawing.Design.UITypeEditor = ComponentModel.TypeDescriptor.GetEditor(GetType(Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of PerScenarioTableHeader)), GetType(System.Drawing.Design.UITypeEditor))
+        Dim editor As System.Drawing.Design.UITypeEditor = ComponentModel.TypeDescriptor.GetEditor(GetType(UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of PerScenarioTableHeader)), GetType(System.Drawing.Design.UITypeEditor))
         Dim provider As New RuntimeServiceProvider
         editor.EditValue(provider, provider, _headers)
     End Sub

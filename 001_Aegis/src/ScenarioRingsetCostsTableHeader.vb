@@ -148,9 +148,9 @@ Implements ICustomTypeDescriptor
 
             Case TableField.CostObjectQuantity
                 result = _roundingProvider.Round(costItem.Quantity)
-                ' The rounding provider runs before "N" formatting. With _decimalPlaces = 2,
+                ' The rounding provider runs before "N" formatting. With two digits (RoundTo 0.01),
                 ' 1234.5 becomes "1,234.50", with separators from the current culture.
-                temp_string = result.ToString("N" & _decimalPlaces)
+                temp_string = result.ToString("N" & _roundingProvider.Digits)
 
                 If _unitPostfix = PostfixOptions.Values Then
                     ' A quantity takes the item's own units as its postfix. The cost columns below
@@ -162,7 +162,7 @@ Implements ICustomTypeDescriptor
 
             Case TableField.CostObjectUnitCost
                 result = _roundingProvider.Round(costItem.CostModelRuleCost)
-                temp_string = result.ToString("N" & _decimalPlaces)
+                temp_string = result.ToString("N" & _roundingProvider.Digits)
 
                 If _unitPostfix = PostfixOptions.Values Then
                     Return $"{temp_string} {currency_symbol}"
@@ -175,7 +175,7 @@ Implements ICustomTypeDescriptor
 
             Case TableField.CostObjectTotal
                 result = _roundingProvider.Round(costItem.TotalCostOfItem)
-                temp_string = result.ToString("N" & _decimalPlaces)
+                temp_string = result.ToString("N" & _roundingProvider.Digits)
 
                 If _unitPostfix = PostfixOptions.Values Then
                     Return $"{temp_string} {currency_symbol}"
@@ -222,7 +222,7 @@ Implements ICustomTypeDescriptor
             Case TableField.CostObjectTotal
                 Dim total As Double = data.Sum(Function(s) s.TotalCostOfItem)
 
-                Dim resultString As String = _roundingProvider.Round(total).ToString("N" & _decimalPlaces)
+                Dim resultString As String = _roundingProvider.Round(total).ToString("N" & _roundingProvider.Digits)
 
                 If _unitPostfix = PostfixOptions.Values Then
                     Return $"{resultString} {currentySymbol}"

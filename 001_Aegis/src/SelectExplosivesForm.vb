@@ -17,6 +17,16 @@ Public Class SelectExplosivesForm
 	''' The list supplied for binding to the grid.
 	''' </summary>
 	Private _explosives As BindingList(Of Explosive)
+
+	''' <summary>The repository's explosives, each with a box to tick; OK keeps the ticked ones in SelectedExplosives.</summary>
+	Public Sub New(globalSettings As GlobalSettings)
+		MyBase.New(globalSettings)
+		InitializeComponent()
+		SelectedExplosives = New List(Of Explosive)
+		_explosives = New BindingList(Of Explosive)(globalSettings.ActiveRepository.Explosives.Items.ToList())
+		StromaGrid1.PrimaryGrid.CheckBoxes = True
+		StromaGrid1.PrimaryGrid.DataSource = _explosives
+	End Sub
 	#End Region
 
 	#Region " Buttons "

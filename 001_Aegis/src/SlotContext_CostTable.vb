@@ -280,6 +280,6 @@ Public Class SlotContext_CostTable
 
 
 	Public Sub New()
-
+		MyBase.New(True)
 	End Sub
 End Class

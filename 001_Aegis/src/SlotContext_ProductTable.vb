@@ -10,6 +10,10 @@ Imports calmeZo.Utilities.Serialization.Binary
 Partial Public Class SlotContext_ProductTable
     Inherits GenericSortableTableItem(Of SlotProductCostTableHeader.TableField)
 
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
     Public Const PI_CURRENCY_SYMBOL = NameOf(CurrencySymbol)
     Dim _productType As CostModelTableItemHelper.ProductType
     Public Const PI_PRODUCT_TYPE = "Product"
@@ -50,8 +54,8 @@ Partial Public Class SlotContext_ProductTable
         rows = New List(Of String())
 
         Dim detonatorValue = SlotProductCostTableHeader.GetScenarioCostItemFromEnum(SlotProductCostTableHeader.TableField.CostObjectTotal)
-        Dim explosiveValue = SlotProductCostTableHeader.GetScenarioCostItemFromEnum(SlotProductCostTableHeader.TableField.SlotProductCostObjectQuantity)
-        Dim primerValue = SlotProductCostTableHeader.GetScenarioCostItemFromEnum(SlotProductCostTableHeader.TableField.CostObjectItemName)
+        Dim explosiveValue = SlotProductCostTableHeader.GetScenarioCostItemFromEnum(SlotProductCostTableHeader.TableField.CostObjectQuantity)
+        Dim primerValue = SlotProductCostTableHeader.GetScenarioCostItemFromEnum(SlotProductCostTableHeader.TableField.CostObjectName)
 
         ' Slot context errors replace the whole table with error rows before any data is grouped.
         errorMessage = CostModelTableItemHelper.CheckErrors_slotContext(_ring)
@@ -82,7 +86,7 @@ Partial Public Class SlotContext_ProductTable
         ' Relative units leave values as stored. Every other choice converts them before
         ' formatting.
         If DisplayedUnits <> CostModelTableItemHelper.DisplayedUnitType.Relative Then
-            list = CostModelTableItemHelper.SetScenarioCostItemsUnits(list, DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.US OrElse (DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.Project AndAlso _project.Metric = True))
+            list = CostModelTableItemHelper.SetScenarioCostItemsUnits(list, DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.Metric OrElse (DisplayedUnits = CostModelTableItemHelper.DisplayedUnitType.Project AndAlso _project.Metric = True))
         End If
 
         For Each costObject In list
@@ -207,7 +211,7 @@ Partial Public Class SlotContext_ProductTable
         ' Fields must be read in the same order writeToStream writes them: parent, optional old
         ' generic block, version, product type, displayed unit, then flag and child data. A parent
         ' version of 3 means an old generic table block comes before this class's own data.
-        If ReadParentFromStream(inputStream, GetType(SlotTable)) = 3 Then
+        If ReadParentFromStream(inputStream, GetType(SlotProductCostTableHeader)) = 3 Then
             ReadOldGenericTableItem(inputStream)
         End If
 

@@ -1755,6 +1755,10 @@ Partial Public Class SlotEditor
 
         Private _points As PointF()
 
+        Public Sub New(points As PointF())
+            _points = points
+        End Sub
+
         Public ReadOnly Property Points As PointF()
             Get
                 Return _points

@@ -27,6 +27,35 @@ Public Class StrengthVariationGridController
     Public insitu_tensile_strength As StrengthVariationDoubleValueWrapper
     Public insitu_compressive_strength As StrengthVariationDoubleValueWrapper
 
+    Public Sub New()
+    End Sub
+
+    ''' <summary>The grid's rows with the comments a saved workbook kept for each of them.</summary>
+    Public Sub New(patternBreakRadiusComment As String, patternBreakTonnageComment As String, patternBreakPowderFactorVolumeComment As String,
+                   patternBreakPowderFactorMassComment As String, patternBreakEnergyFactorComment As String, shatterZoneRadiusComment As String,
+                   shatterZoneTonnageComment As String, crushZoneRadiusComment As String, crushZoneTonnageComment As String,
+                   minimumRadiusComment As String, minimumTonnageComment As String, maximumRadiusComment As String,
+                   maximumTonnageComment As String, equivalentPatternComment As String, insituTensileStrengthComment As String,
+                   insituCompressiveStrengthComment As String)
+        InitializeVariationWrappers()
+        pattern_break_radius.Comments = patternBreakRadiusComment
+        pattern_break_tonnage.Comments = patternBreakTonnageComment
+        pattern_break_powder_factor_volume.Comments = patternBreakPowderFactorVolumeComment
+        pattern_break_powder_factor_mass.Comments = patternBreakPowderFactorMassComment
+        pattern_break_energy_factor.Comments = patternBreakEnergyFactorComment
+        shatter_zone_radius.Comments = shatterZoneRadiusComment
+        shatter_zone_tonnage.Comments = shatterZoneTonnageComment
+        crush_zone_radius.Comments = crushZoneRadiusComment
+        crush_zone_tonnage.Comments = crushZoneTonnageComment
+        minimum_radius.Comments = minimumRadiusComment
+        minimum_tonnage.Comments = minimumTonnageComment
+        maximum_radius.Comments = maximumRadiusComment
+        maximum_tonnage.Comments = maximumTonnageComment
+        equivalent_pattern.Comments = equivalentPatternComment
+        insitu_tensile_strength.Comments = insituTensileStrengthComment
+        insitu_compressive_strength.Comments = insituCompressiveStrengthComment
+    End Sub
+
 #Region "Private fields"
 
     Private _DisplayUnitSelector As Boolean

@@ -117,10 +117,9 @@ Public Class SurveyedHolesManualImportGridController
                 Me.OnPropertyChanged(NameOf(isUnitsImperial))
                 Me.OnPropertyChanged(NameOf(isUnitsProject))
                 Return
-            Case NameOf(DisplaySettings.UseCommas),
-                    NameOf(DisplaySettings.NumDecimalDigits),
-                    NameOf(DisplaySettings.DistanceUnits),
-                    NameOf(DisplaySettings.AngleUnits)
+            Case NameOf(DisplaySettings.NumDecimalDigits),
+                    NameOf(DisplaySettings.ShowTrailingZeros),
+                    NameOf(DisplaySettings.ErrorThresholdSettings)
                 Me.OnErrorThreshholdUpdated()
                 Return
             Case Else

@@ -34,7 +34,7 @@ Public Class SurveyedHolesManualImportGridSettingsSection
 
     Private Sub Initialize_UI()
 
-        Dim use_english As Boolean = (_settings.Units = AwesomeGridEnumerations.GridUnits.English AndAlso _settings.IsProjectMetric) OrElse _settings.Units = AwesomeGridEnumerations.GridUnits.Metric
+        Dim use_english As Boolean = (_settings.Units = AwesomeGridEnumerations.GridUnits.Project AndAlso _settings.IsProjectMetric) OrElse _settings.Units = AwesomeGridEnumerations.GridUnits.Metric
 
         ' Project is left out, so the list offers only the explicit unit systems.
         Me.cbo_units.ExcludedEnums = (New [Enum]() {AwesomeGridEnumerations.GridUnits.Project}).ToList
@@ -43,12 +43,12 @@ Public Class SurveyedHolesManualImportGridSettingsSection
         ' Collar, length and toe thresholds share one millimetre/inch converter and the same
         ' decimal count.
         Dim len_converter As New UUBase.Common.Math.Units.LengthConverter(UUBase.Common.Math.Units.Length.Unit.Millimeter, UUBase.Common.Math.Units.Length.Unit.Inch)
-        Call {Me.dui_collar_error_threshhold, Me.dui_length_error_threshhold, Me.dui_toe_error_threshhold}.Initialize(len_converter, UUBase.Common.Math.Units.Length.Unit.Millimeter, UUBase.Common.Math.Units.Length.Unit.Inch, use_english, _settings.NumDecimalDigits)
+        ControlExtensions.Initialize(New Control() {Me.dui_collar_error_threshhold, Me.dui_length_error_threshhold, Me.dui_toe_error_threshhold}, len_converter, UUBase.Common.Math.Units.Length.Unit.Millimeter, UUBase.Common.Math.Units.Length.Unit.Inch, use_english, _settings.NumDecimalDigits)
 
         ' Degrees on both sides, so the rotation value is shown unconverted whatever the unit
         ' choice.
         Dim tmrm As New UUBase.Common.Math.Units.AngleConventionConverter(UUBase.Common.Math.Units.AngleConvention.Unit.AngularDegree, UUBase.Common.Math.Units.AngleConvention.Unit.AngularDegree)
-        Call {Me.dui_rotation_error_threshhold}.Initialize(tmrm, UUBase.Common.Math.Units.AngleConvention.Dimension.Rotation, UUBase.Common.Math.Units.AngleConvention.Dimension.Rotation, use_english, _settings.NumDecimalDigits)
+        ControlExtensions.Initialize(New Control() {Me.dui_rotation_error_threshhold}, tmrm, UUBase.Common.Math.Units.AngleConvention.Dimension.Rotation, UUBase.Common.Math.Units.AngleConvention.Dimension.Rotation, use_english, _settings.NumDecimalDigits)
 
     End Sub
 

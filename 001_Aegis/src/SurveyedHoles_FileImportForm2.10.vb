@@ -287,7 +287,7 @@ Partial Public Class SurveyedHoles_FileImportForm2
                 _reader.Load(filename)
             Catch ex As Exception When TypeOf ex Is UU_IO.AbstractRingReader.RingReaderException OrElse TypeOf ex Is System.Xml.XmlException
                 ' Removing the failed file's details keeps it out of Filenames.
-                Dim file = _reader.FileDetails.Where(Function(fD) fD.SourceFilename = filename).ElementAtOrDefault(0)
+                Dim file = _reader.FileDetails.Where(Function(fD) fD.Filename = filename).ElementAtOrDefault(0)
                 If file IsNot Nothing Then
                     _reader.FileDetails.Remove(file)
                 End If
@@ -308,7 +308,7 @@ Partial Public Class SurveyedHoles_FileImportForm2
         ' The IREDES controls are shown only for IREDES files without a transformation matrix.
         UpdateUIComponentsSizeAndLocations(_isIredesXml AndAlso Not isTransformationEnabled)
 
-        Filenames = _reader.FileDetails.Select(Function(fD) fD.SourceFilename).ToList()
+        Filenames = _reader.FileDetails.Select(Function(fD) fD.Filename).ToList()
 
         LoadRingHoleBinding()
 
@@ -332,5 +332,12 @@ Partial Public Class SurveyedHoles_FileImportForm2
 
     End Sub
 #End Region
+
+    ''' <summary>The kinds of surveyed-hole files the file dialog offers.</summary>
+    Private Enum fileFormatSelector3
+        SurveyFiles
+        IredesQualityReport
+        Csv
+    End Enum
 
 End Class

@@ -81,7 +81,7 @@ Partial Public Class SurveyedHoles_FileImportForm2
 
     Private Sub reloadGrids()
 
-        loadGrids()
+        RefreshData()
 
     End Sub
 

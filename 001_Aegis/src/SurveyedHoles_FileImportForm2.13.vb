@@ -450,11 +450,13 @@ Partial Public Class SurveyedHoles_FileImportForm2
 
                     ' Pivot points are copied only when the planned ring has any.
                     If RingEntityCalculations.GetPivotCount(match.PlannedRing) > 0 Then
-                        newRing.Ring.PivotPoints = match.PlannedRing.Ring.PivotPoints
+                        newRing.Ring.PivotPoints.Clear()
+                        newRing.Ring.PivotPoints.AddRange(match.PlannedRing.Ring.PivotPoints)
                     End If
 
                     newRing.PivotingRegionIsManual = match.PlannedRing.PivotingRegionIsManual
-                    newRing.Ring.UnDrilledHoles = match.PlannedRing.Ring.UnDrilledHoles
+                    newRing.Ring.UnDrilledHoles.Clear()
+                    newRing.Ring.UnDrilledHoles.AddRange(match.PlannedRing.Ring.UnDrilledHoles)
 
                 End If
 

@@ -148,16 +148,16 @@ Partial Public Class SurveyedHoles_FileImportForm2
     ''' </summary>
     Public ReadOnly Property AreChargesCoppied As Boolean
         Get
-            Return pCopyCharges = ChargingEnum.Charges OrElse pCopyCharges = ChargingEnum.ChargesAndBlast
+            Return pCopyCharges = SurveyedHoles_ManualImportForm2.ChargingEnum.Charges OrElse pCopyCharges = SurveyedHoles_ManualImportForm2.ChargingEnum.ChargesAndBlast
         End Get
     End Property
 
-    Dim pCopyCharges As ChargingEnum
-    Public Property CopyCharges As ChargingEnum
+    Dim pCopyCharges As SurveyedHoles_ManualImportForm2.ChargingEnum
+    Public Property CopyCharges As SurveyedHoles_ManualImportForm2.ChargingEnum
         Get
             Return pCopyCharges
         End Get
-        Set(value As ChargingEnum)
+        Set(value As SurveyedHoles_ManualImportForm2.ChargingEnum)
             ' Unlike the other setters, this one raises no PropertyChanging, so listeners cannot
             ' veto it. HoleLayoutControl1 must already exist when a new value is assigned.
             If value <> pCopyCharges Then
@@ -205,11 +205,11 @@ Partial Public Class SurveyedHoles_FileImportForm2
             ' TransformationType even when only the origin or drill height changed.
             Case NameOf(TransformationType), NameOf(TransformationOrigin), NameOf(DrillHeight)
                 ComboBox_CoordType.SelectedItem = TransformationType
-                UpdateTransformation()
+                GenerateRingSet()
             Case ""
-                OnOptionAChanged(sender, e)
+                Rdo_ReferenceLine_CheckedChanged(sender, e)
             Case ""
-                OnOptionBChanged(sender, e)
+                Rdo_DrillPivotHeight_CheckedChanged(sender, e)
         End Select
     End Sub
 
@@ -243,8 +243,8 @@ Partial Public Class SurveyedHoles_FileImportForm2
         _global.StringMap(collarErrorKey) = CollarErrorThreshold.ToString(CultureInfo.InvariantCulture)
         ' Runs after the threshold is stored, so the grid refresh and the hole error update both
         ' use the new value.
-        RefreshHoleGrids()
-        UpdateHoleErrors()
+        reloadGrids()
+        applyBackgroundColors()
     End Sub
 
     Private Sub OnToeErrorThresholdChanged(sender As Object, e As PropertyNotificationEventArgs)
@@ -253,8 +253,8 @@ Partial Public Class SurveyedHoles_FileImportForm2
             TxtB_ToeError.Value = threshold
         End If
         _global.StringMap(toeErrorKey) = ToeErrorThreshold.ToString(CultureInfo.InvariantCulture)
-        RefreshHoleGrids()
-        UpdateHoleErrors()
+        reloadGrids()
+        applyBackgroundColors()
     End Sub
 
     Private Sub OnLengthErrorThresholdChanged(sender As Object, e As PropertyNotificationEventArgs)
@@ -263,8 +263,8 @@ Partial Public Class SurveyedHoles_FileImportForm2
             TxtB_LengthError.Value = threshold
         End If
         _global.StringMap(lengthErrorKey) = LengthErrorThreshold.ToString(CultureInfo.InvariantCulture)
-        RefreshHoleGrids()
-        UpdateHoleErrors()
+        reloadGrids()
+        applyBackgroundColors()
     End Sub
 
     ''' <summary>
@@ -279,6 +279,35 @@ Partial Public Class SurveyedHoles_FileImportForm2
         TxtB_ToeError.DisplayBaseUnits = DisplayBaseUnits
         TxtB_LengthError.DisplayBaseUnits = DisplayBaseUnits
         HoleLayoutControl1.DisplayBaseUnits = DisplayBaseUnits
-        RefreshHoleGrids()
+        reloadGrids()
     End Sub
+    Public ReadOnly Property BottomRight As Point Implements IParentForm.BottomRight
+        Get
+            Return New Point(MyBase.Right, MyBase.Bottom)
+        End Get
+    End Property
+
+    Public Property ControlsEnabled As Boolean Implements IParentForm.ControlsEnabled
+
+    Public Sub focus() Implements IParentForm.focus
+        MyBase.Focus()
+    End Sub
+
+    Public Sub ShowChildForm(child As ChildFormSuperClass) Implements IParentForm.ShowChildForm
+        child.Show(Me)
+    End Sub
+
+    Public Sub Save() Implements IParentForm.Save
+    End Sub
+
+    ''' <summary>Where the surveyed rings are placed from: the ring set's reference line or the drill's pivot height.</summary>
+    Public Enum OriginType
+        ReferenceLine
+        DrillHeight
+    End Enum
+
+    ''' <summary>The form's docking helper; the form holds one but asks nothing of it.</summary>
+    Private Class DockingHelper
+    End Class
+
 End Class

@@ -67,7 +67,7 @@ Partial Public Class SurveyedHoles_FileImportForm2
         ' Selection handlers stay detached while the list is rebuilt, so clearing, adding and
         ' preselecting items never reaches ComboBoxScenario_SelectedValueChanged; the handler is
         ' attached again at the end.
-        RemoveHandler ComboBoxExScenario.SelectedValueChanged, AddressOf ComboBoxScenario_SelectedValueChanged
+        RemoveHandler ComboBoxExScenario.SelectedValueChanged, AddressOf ComboBoxExScenario_SelectedIndexChanged
         ComboBoxExScenario.Items.Clear()
         ComboBoxExScenario.Items.Clear()
         ComboBoxExScenario.SelectedItem = Nothing
@@ -93,12 +93,12 @@ Partial Public Class SurveyedHoles_FileImportForm2
             ' the none item.
             ComboBoxExScenario.SelectedItem = noneItem
         End If
-        AddHandler ComboBoxExScenario.SelectedValueChanged, AddressOf ComboBoxScenario_SelectedValueChanged
+        AddHandler ComboBoxExScenario.SelectedValueChanged, AddressOf ComboBoxExScenario_SelectedIndexChanged
     End Sub
 
     Private Sub RefreshStopes()
         ' Detached for the same reason as in RefreshScenarios.
-        RemoveHandler ComboBoxExStope.SelectedValueChanged, AddressOf ComboBoxStope_SelectedValueChanged
+        RemoveHandler ComboBoxExStope.SelectedValueChanged, AddressOf ComboBoxExStope_SelectedIndexChanged
         ComboBoxExStope.Items.Clear()
         ComboBoxExStope.DisplayMember = "Text"
         Dim noneItem = New DevComponents.Editors.ComboItem(My.Resources.UI_Strings.str_None1)
@@ -106,7 +106,7 @@ Partial Public Class SurveyedHoles_FileImportForm2
         ComboBoxExStope.Items.Add(noneItem)
         If Me.stopeScenario IsNot Nothing Then
             If (Me.stopeScenario.RingSets IsNot Nothing) Then
-                For Each rset In Me.stopeScenario.RingSets
+                For Each rset As RingSet In Me.stopeScenario.RingSets
                     Dim item = New DevComponents.Editors.ComboItem(rset.ID)
                     item.Tag = rset
                     ComboBoxExStope.Items.Add(item)
@@ -122,21 +122,21 @@ Partial Public Class SurveyedHoles_FileImportForm2
         If (Me.selectedStope Is Nothing) Then
             ComboBoxExStope.SelectedItem = noneItem
         End If
-        AddHandler ComboBoxExStope.SelectedValueChanged, AddressOf ComboBoxStope_SelectedValueChanged
+        AddHandler ComboBoxExStope.SelectedValueChanged, AddressOf ComboBoxExStope_SelectedIndexChanged
     End Sub
 
     Private Sub RefreshUnits()
-        RemoveHandler UnitsComboBox.SelectedIndexChanged, AddressOf Me.UnitComboBoxItem_SelectedIndexChanged
-        UnitsComboBox.Items.Add(New DevComponents.Editors.ComboItem(My.Resources.UI_Strings.str_Project) With {.Tag = UnitsOptions.Project})
-        UnitsComboBox.Items.Add(New DevComponents.Editors.ComboItem(My.Resources.UI_Strings.str_Metric2) With {.Tag = UnitsOptions.Metric})
-        UnitsComboBox.Items.Add(New DevComponents.Editors.ComboItem(My.Resources.UI_Strings.str_Imperial2) With {.Tag = UnitsOptions.Imperial})
+        RemoveHandler UnitsComboBox.SelectedIndexChanged, AddressOf Me.OnUnitsComboBoxSelectedIndexChanged
+        UnitsComboBox.Items.Add(New DevComponents.Editors.ComboItem(My.Resources.UI_Strings.str_Project) With {.Tag = 0})
+        UnitsComboBox.Items.Add(New DevComponents.Editors.ComboItem(My.Resources.UI_Strings.str_Metric2) With {.Tag = 1})
+        UnitsComboBox.Items.Add(New DevComponents.Editors.ComboItem(My.Resources.UI_Strings.str_Imperial2) With {.Tag = 2})
         ' Index 0 is the Project item, because it is added first.
         UnitsComboBox.SelectedIndex = 0
-        AddHandler UnitsComboBox.SelectedIndexChanged, AddressOf Me.UnitComboBoxItem_SelectedIndexChanged
+        AddHandler UnitsComboBox.SelectedIndexChanged, AddressOf Me.OnUnitsComboBoxSelectedIndexChanged
     End Sub
 
     Private Sub RefreshTransformations()
-        RemoveHandler ComboBox_CoordType.SelectedIndexChanged, AddressOf ComboBox_CoordType_SelectedIndexChanged
+        RemoveHandler ComboBox_CoordType.SelectedIndexChanged, AddressOf ComboBox_CoordType_SelectedValueChanged
         ' Item index equals the Transformation value, so index 1 preselects Transformation value
         ' 1.
         For i = 0 To 12
@@ -146,7 +146,7 @@ Partial Public Class SurveyedHoles_FileImportForm2
         ComboBox_CoordType.DropDownStyle = ComboBoxStyle.DropDownList
         ComboBox_CoordType.PopupCloseButtonVisible = False
         ComboBox_CoordType.SelectedIndex = 1
-        AddHandler ComboBox_CoordType.SelectedIndexChanged, AddressOf ComboBox_CoordType_SelectedIndexChanged
+        AddHandler ComboBox_CoordType.SelectedIndexChanged, AddressOf ComboBox_CoordType_SelectedValueChanged
     End Sub
 
     Private Sub RefreshData()
@@ -234,6 +234,26 @@ Partial Public Class SurveyedHoles_FileImportForm2
         End If
 
         Me.RefreshHolesBinding(ringMatch)
+    End Sub
+
+    ''' <summary>The ring grid shows the ring matches.</summary>
+    Private Sub RefreshBinding()
+        Me.StromaSuperGrid_Rings.PrimaryGrid.DataSource = Me.ringMatches
+    End Sub
+
+    ''' <summary>The hole grid shows the hole matches of the ring match given.</summary>
+    Private Sub RefreshHolesBinding(ByVal ringMatch As SureveyedHoles.RingMatch)
+        If ringMatch Is Nothing OrElse Not Me.holeMatches.ContainsKey(ringMatch) Then Return
+        Me.StromaSuperGrid_Holes.PrimaryGrid.DataSource = Me.holeMatches(ringMatch)
+    End Sub
+
+    ''' <summary>A hole match added, removed or changed: the grids are coloured again by the error thresholds.</summary>
+    Private Sub ChildHoleListChanged(sender As Object, e As System.ComponentModel.ListChangedEventArgs)
+        applyBackgroundColors()
+    End Sub
+
+    Private Sub ChildHoleChanged(sender As Object, e As PropertyNotificationEventArgs)
+        applyBackgroundColors()
     End Sub
 
 End Class

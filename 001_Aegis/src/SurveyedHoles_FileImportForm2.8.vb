@@ -125,7 +125,7 @@ Partial Public Class SurveyedHoles_FileImportForm2
 
         ' Ring buttons depend only on the hole pairing and inclusion, so other columns skip that
         ' refresh.
-        If String.Equals(propertyName, PropertyNameResolver(Of SureveyedHoles.HoleMatch)(Function(x) x.PlannedHole)) OrElse String.Equals(propertyName, PropertyNameResolver(Of SureveyedHoles.HoleMatch)(Function(x) x.SurveyedHole)) OrElse String.Equals(propertyName, PropertyNameResolver(Of SureveyedHoles.HoleMatch)(Function(x) x.IncludeHole)) Then
+        If String.Equals(propertyName, NameOf(SureveyedHoles.HoleMatch.PlannedHole)) OrElse String.Equals(propertyName, NameOf(SureveyedHoles.HoleMatch.SurveyedHole)) OrElse String.Equals(propertyName, NameOf(SureveyedHoles.HoleMatch.IncludeHole)) Then
             Grid_Rings_UpdateButtons()
         End If
 
@@ -158,10 +158,10 @@ Partial Public Class SurveyedHoles_FileImportForm2
                 'Update CAD
                 If currentHoleMatch IsNot Nothing Then
                     If currentHoleMatch.SurveyedHole IsNot Nothing Then
-                        CadViewport.CADPaths.AddRange(Grid_Holes_CreateCadRepresentations(currentHoleMatch.SurveyedHole))
+                        CadViewport.CADPaths.AddRange(DrawHole(currentHoleMatch.SurveyedHole))
                     End If
                     If currentHoleMatch.PlannedHole IsNot Nothing Then
-                        CadViewport.CADPaths.AddRange(Grid_Holes_CreateCadRepresentations(currentHoleMatch.PlannedHole))
+                        CadViewport.CADPaths.AddRange(DrawHole(currentHoleMatch.PlannedHole))
                     End If
 
                     ' The resulting hole is highlighted only when exactly one row is selected.
@@ -255,7 +255,7 @@ Partial Public Class SurveyedHoles_FileImportForm2
 
         ' The ring grid's include column shares HoleMatch.IncludeHole's property name. Toggling it
         ' sets IncludeHole on every hole of that ring.
-        If String.Equals(If(args.GridCell.GridColumn IsNot Nothing, args.GridCell.GridColumn.DataPropertyName, Nothing), PropertyNameResolver(Of SureveyedHoles.HoleMatch)(Function(x) x.IncludeHole)) Then
+        If String.Equals(If(args.GridCell.GridColumn IsNot Nothing, args.GridCell.GridColumn.DataPropertyName, Nothing), NameOf(SureveyedHoles.HoleMatch.IncludeHole)) Then
             For Each holeMatch In _validRings_Map(aRingMatch)
                 holeMatch.IncludeHole = CBool(args.NewValue)
             Next

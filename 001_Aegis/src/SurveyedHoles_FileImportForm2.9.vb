@@ -52,8 +52,8 @@ Partial Public Class SurveyedHoles_FileImportForm2
         PopulateMatchedEntityPane(changedMatch.PlannedRing, changedMatch.SurveyedRing)
         AddHandler ringMatchList.ItemChanged, AddressOf RingMatchListPropertyChanged
 
-        RingMatchSelected(changedMatch)
-        PopulateHoleMatches(changedMatch)
+        RefreshHolesBinding(changedMatch)
+        RefreshSurveyedHolesMatch(changedMatch)
 
         Dim oldRing As RingEntity = CType(args.OldValue, RingEntity)
         Dim newRing As RingEntity = CType(args.NewValue, RingEntity)
@@ -130,13 +130,13 @@ Partial Public Class SurveyedHoles_FileImportForm2
             End If
 
             changedList.Insert(pos, newMatch)
-            RingMatchSelected(newMatch)
+            RefreshHolesBinding(newMatch)
         End If
 
         ' Grids are refreshed only after both lists have finished their first population, so
         ' changes made during loading do not redraw them.
         If IsSurveyListPopulated AndAlso IsRingmatchListPopulated Then
-            UpdateMatchingGrids()
+            applyBackgroundColors()
         End If
     End Sub
 
@@ -231,18 +231,18 @@ Partial Public Class SurveyedHoles_FileImportForm2
         End If
 
         If IsSurveyListPopulated AndAlso IsRingmatchListPopulated Then
-            UpdateMatchingGrids()
+            applyBackgroundColors()
         End If
     End Sub
 
     Private Sub ButtonColorOptions_Click(sender As Object, e As EventArgs) Handles ButtonRingViewSurveyed.Click
-        Dim optionsDialog As New ColourOptions(_global, My.Resources.UI_Strings.str_Surveyed_Hole_Display_Settings, NameOf(OptionsAppSettings.CADSurveyedHoleLineColorNET), NameOf(OptionsAppSettings.CADSurveyedHoleTextColorNET), NameOf(OptionsAppSettings.CADSurveyedHoleFillColorNET))
+        Dim optionsDialog As New ColourOptions(_global, My.Resources.UI_Strings.str_Surveyed_Hole_Display_Settings, NameOf(My.MySettings.CADSurveyedHoleLineColorNET), NameOf(My.MySettings.CADSurveyedHoleTextColorNET), NameOf(My.MySettings.CADSurveyedHoleFillColorNET))
         ' Modeless, so the form stays usable while the colour options are open.
         optionsDialog.Show(Me)
     End Sub
 
     Private Sub ButtonColorOptions_Click2(sender As Object, e As EventArgs)
-        Dim optionsDialog As New ColourOptions(_global, My.Resources.UI_Strings.str_Planned_Hole_Display_Settings, NameOf(OptionsAppSettings.CADPlannedHoleLineColorNET), NameOf(OptionsAppSettings.CADPlannedHoleTextColorNET), NameOf(OptionsAppSettings.CADPlannedHoleFillColorNET))
+        Dim optionsDialog As New ColourOptions(_global, My.Resources.UI_Strings.str_Planned_Hole_Display_Settings, NameOf(My.MySettings.CADPlannedHoleLineColorNET), NameOf(My.MySettings.CADPlannedHoleTextColorNET), NameOf(My.MySettings.CADPlannedHoleFillColorNET))
         optionsDialog.Show(Me)
     End Sub
 
@@ -263,13 +263,13 @@ Partial Public Class SurveyedHoles_FileImportForm2
     Private Sub Picker_SelectedColorChanged(sender As Object, e As EventArgs)
 
         CADPlannedHoleColor = PlannedHoleColorPicker.SelectedColor
-        RefreshHoleLayout()
+        HoleLayoutControl1.Invalidate()
     End Sub
 
     Private Sub Picker_SelectedColorChanged1(sender As Object, e As EventArgs)
 
         CADSurveyedHoleColor = SurveyedHoleColorPicker.SelectedColor
-        RefreshHoleLayout()
+        HoleLayoutControl1.Invalidate()
     End Sub
 
     Private Sub TxtB_ErrorChanged(sender As Object, e As EventArgs)
@@ -352,13 +352,13 @@ Partial Public Class SurveyedHoles_FileImportForm2
 
             If ringMatchRes.ElementAtOrDefault(0) IsNot Nothing Then
                 ringMatchRes.ElementAtOrDefault(0).PlannedRing = plannedRing
-                PopulateHoleMatches(ringMatchRes.ElementAtOrDefault(0))
+                RefreshSurveyedHolesMatch(ringMatchRes.ElementAtOrDefault(0))
             End If
         Next
         IsSurveyListPopulated = True
 
         If IsRingmatchListPopulated AndAlso IsSurveyListPopulated Then
-            UpdateMatchingGrids()
+            applyBackgroundColors()
         End If
 
     End Sub

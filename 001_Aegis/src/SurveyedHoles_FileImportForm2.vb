@@ -183,7 +183,7 @@ Partial Public Class SurveyedHoles_FileImportForm2
     Public Const DRILL_HEIGHT_PROPERTY_IDENTIFIER As String = "DrillHeight"
     Private _drillHeight As Double
 
-    Private _chargingType As SurveyedHoles_FileImportForm2.ChargingEnum
+    Private _chargingType As SurveyedHoles_ManualImportForm2.ChargingEnum
     Public Const PI_COPY_CHARGES As String = "CopyCharges"
     Private _copyCharges As Boolean
 

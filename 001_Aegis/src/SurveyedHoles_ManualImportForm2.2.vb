@@ -25,8 +25,6 @@ Partial Public Class SurveyedHoles_ManualImportForm2
     Private _chargingStringMapID As String
     Private _chargePositionsStringMapID As String
 
-    Public Event PropertyChanging As INotifyPropertyChangedNotification.PropertyChangingEventHandler Implements INotifyPropertyChangedNotification.PropertyChanging
-
     Private _cadPlannedHoleColor As Drawing.Color
     Private _cadSurveyedHoleColor As Drawing.Color
 
@@ -80,9 +78,9 @@ Partial Public Class SurveyedHoles_ManualImportForm2
                 ' for confirmation.
                 _dataEdited = False
                 SurveyedHolesManualImportGrid1.Controller.EntryType = Controller.EntryType
-                ResetButtonCheckStates(Controller.EntryType)
+                entry_type_check_selector(Controller.EntryType)
             Case NameOf(SurveyedHoles_ManualImport_Controller.SelectedRingSet)
-                ReloadHoleLayout()
+                update_hole_grid()
                 If Controller.SourceRingSet Is Nothing Then
                     ' With no source ring set, the grid has nothing to head or total, so its
                     ' header and footer are hidden.
@@ -97,7 +95,7 @@ Partial Public Class SurveyedHoles_ManualImportForm2
                 SurveyedHolesManualImportGrid1.SetRows(Controller.Rows)
             Case NameOf(SurveyedHoles_ManualImport_Controller.CopyCharges)
                 HoleLayoutControl1.ShowCharges = Me.AreChargesCoppied
-            Case NameOf(SurveyedHoles_ManualImport_Controller.Side)
+            Case "Side"
                 ' With no ring set or drill there is no rotation convention, so the grid gets
                 ' Nothing.
                 SurveyedHolesManualImportGrid1.AngluarConverter = If(Controller.SelectedRingSet IsNot Nothing AndAlso Controller.SelectedRingSet.Drill IsNot Nothing, Controller.SelectedRingSet.Drill.RotationAngularConvention, Nothing)
@@ -315,7 +313,7 @@ Partial Public Class SurveyedHoles_ManualImportForm2
         End If
 
         ' When this check returns False, the current entry type is kept unchanged.
-        If Not CheckButtonCheckState() Then
+        If Not ConfirmLoseSettingsIfNeeded() Then
 
             Exit Sub
         End If
@@ -324,7 +322,7 @@ Partial Public Class SurveyedHoles_ManualImportForm2
 
         ' The button states are reset after the controller changes, so the checked button matches
         ' the active entry type.
-        ResetButtonCheckStates(Controller.EntryType)
+        entry_type_check_selector(Controller.EntryType)
     End Sub
 
     Private Sub btn_toe_Click(sender As Object, e As EventArgs) Handles btn_toe.Click
@@ -333,14 +331,14 @@ Partial Public Class SurveyedHoles_ManualImportForm2
             Exit Sub
         End If
 
-        If Not CheckButtonCheckState() Then
+        If Not ConfirmLoseSettingsIfNeeded() Then
 
             Exit Sub
         End If
 
         Controller.EntryType = EntryType.Toe
 
-        ResetButtonCheckStates(Controller.EntryType)
+        entry_type_check_selector(Controller.EntryType)
 
     End Sub
 
@@ -350,13 +348,13 @@ Partial Public Class SurveyedHoles_ManualImportForm2
             Exit Sub
         End If
 
-        If Not CheckButtonCheckState() Then
+        If Not ConfirmLoseSettingsIfNeeded() Then
 
             Exit Sub
         End If
 
         Controller.EntryType = EntryType.Length
-        ResetButtonCheckStates(Controller.EntryType)
+        entry_type_check_selector(Controller.EntryType)
     End Sub
 
     Private Sub btn_collar_and_toe_Click(sender As Object, e As EventArgs) Handles btn_collar_and_toe.Click
@@ -365,12 +363,12 @@ Partial Public Class SurveyedHoles_ManualImportForm2
             Exit Sub
         End If
 
-        If Not CheckButtonCheckState() Then
+        If Not ConfirmLoseSettingsIfNeeded() Then
             Exit Sub
         End If
 
         Controller.EntryType = EntryType.CollarAndToe
-        ResetButtonCheckStates(Controller.EntryType)
+        entry_type_check_selector(Controller.EntryType)
 
     End Sub
 
@@ -380,14 +378,49 @@ Partial Public Class SurveyedHoles_ManualImportForm2
             Exit Sub
         End If
 
-        If Not CheckButtonCheckState() Then
+        If Not ConfirmLoseSettingsIfNeeded() Then
             Exit Sub
         End If
 
         Controller.EntryType = EntryType.CollarLengthAndRotation
 
-        ResetButtonCheckStates(Controller.EntryType)
+        entry_type_check_selector(Controller.EntryType)
 
+    End Sub
+
+    ''' <summary>The entry-type buttons can be used once a source ring set is chosen.</summary>
+    Private Sub EnableEntryButtons()
+        Dim enabled As Boolean = Controller.SourceRingSet IsNot Nothing
+        btn_collar.Enabled = enabled
+        btn_toe.Enabled = enabled
+        btn_length.Enabled = enabled
+        btn_collar_and_toe.Enabled = enabled
+        btn_collar_length_rotation.Enabled = enabled
+    End Sub
+
+    ''' <summary>The grid takes the selected ring set's rows, entry type and rotation convention.</summary>
+    Private Sub SetupSurveyGrid()
+        SurveyedHolesManualImportGrid1.Controller.EntryType = Controller.EntryType
+        SurveyedHolesManualImportGrid1.AngluarConverter = If(Controller.SelectedRingSet IsNot Nothing AndAlso Controller.SelectedRingSet.Drill IsNot Nothing, Controller.SelectedRingSet.Drill.RotationAngularConvention, Nothing)
+        SurveyedHolesManualImportGrid1.SetRows(Controller.Rows)
+        SurveyedHolesManualImportGrid1.SetHeaderVisible(Controller.SourceRingSet IsNot Nothing)
+        SurveyedHolesManualImportGrid1.SetFooterVisible(Controller.SourceRingSet IsNot Nothing)
+    End Sub
+
+    ''' <summary>OK accepts the survey once a ring set holds rows.</summary>
+    Private Sub UpdateAcceptState()
+        okButton.Enabled = Controller.SelectedRingSet IsNot Nothing AndAlso Controller.Rows IsNot Nothing AndAlso Controller.Rows.Count > 0
+    End Sub
+
+    ''' <summary>The ring view is drawn again (charge positions or rows changed).</summary>
+    Private Sub update_ring_display()
+        HoleLayoutControl1.UpdateView()
+    End Sub
+
+    ''' <summary>The holes are painted again in the ring view and the 3-D view (colours or selection changed).</summary>
+    Private Sub refresh_hole_display()
+        HoleLayoutControl1.Invalidate()
+        CadViewport.Invalidate()
     End Sub
 
 End Class

@@ -23,6 +23,4 @@ Partial Class SurveyedHoles_ManualImportForm2
     Friend WithEvents LabelX6 As DevComponents.DotNetBar.LabelX
     Friend WithEvents cbo_charge_position As CalteNor.EnumerationComboBox
 
-    Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements UUBase.Common.BindingList.INotifyPropertyChangedNotification.PropertyChanged
-    Public Event PropertyChanging As UUBase.Common.BindingList.INotifyPropertyChangedNotification.PropertyChangingEventHandler Implements UUBase.Common.BindingList.INotifyPropertyChangedNotification.PropertyChanging
 End Class

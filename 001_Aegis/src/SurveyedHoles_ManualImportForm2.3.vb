@@ -237,7 +237,7 @@ Partial Public Class SurveyedHoles_ManualImportForm2
                 Dim collar = e.SelectedRow
                 ' Expects a ring set to be selected. The first ring holding the hole is used; if
                 ' no ring holds it, SelectedRing becomes Nothing.
-                Controller.SelectedRingSet.SelectedRing = (From ring In Controller.SelectedRingSet.RingEntities Where ring.ContainsHole(collar.Hole.ID)).ElementAtOrDefault(0)
+                Controller.SelectedRingSet.SelectedRing = (From ring In Controller.SelectedRingSet.RingEntities Where ring.Ring IsNot Nothing AndAlso ring.Ring.Holes.Contains(collar.Hole)).ElementAtOrDefault(0)
                 Me.HoleLayoutControl1.SelectedRing = Controller.SelectedRingSet.SelectedRing
                 Me.HoleLayoutControl1.SelectedHole = collar.Hole
                 HoleLayoutControl1.Refresh()

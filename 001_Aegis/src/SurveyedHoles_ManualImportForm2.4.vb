@@ -88,7 +88,7 @@ Partial Public Class SurveyedHoles_ManualImportForm2
         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_IMPORT_SURVEYED_HOLES__MANUAL__WINDOW__)
     End Sub
 
-    Public ReadOnly Property BottomRight As Point
+    Public ReadOnly Property BottomRight As Point Implements IParentForm.BottomRight
         Get
             ' Right and Bottom are in the parent's coordinates, which for a top-level form are
             ' screen coordinates.
@@ -96,7 +96,7 @@ Partial Public Class SurveyedHoles_ManualImportForm2
         End Get
     End Property
 
-    Public Property ControlsEnabled As Boolean
+    Public Property ControlsEnabled As Boolean Implements IParentForm.ControlsEnabled
         Get
             Return mControlsEnabled
         End Get

@@ -101,14 +101,14 @@ Partial Class SurveyedHoles_ManualImportForm2
         Me.CadViewport.CancelContextMenuItemVisible = False
         Me.CadViewport.CursorAnnotation = Nothing
         Me.CadViewport.DisplayBaseUnits = True
-        Me.CadViewport.DisplayHints = UU_CAD.CADViewportControl.CADHintWindowDisplayStatus.DrawHint
+        Me.CadViewport.DisplayHints = UU_CAD.CADViewportControl.CADHintWindowDisplayStatus.Full_CAD_Integration
         Me.CadViewport.DrawArrowHead = False
         Me.CadViewport.DrawSurface = True
         Me.CadViewport.ErrorMessage = Nothing
         Me.CadViewport.HintWindowBackgroundColor = System.Drawing.Color.FromArgb(CType(CType(200, Byte), Integer), CType(CType(220, Byte), Integer), CType(CType(246, Byte), Integer))
         Me.CadViewport.HintWindowTextColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(71, Byte), Integer), CType(CType(85, Byte), Integer))
         Me.CadViewport.Name = "CadViewport"
-        Me.CadViewport.RenderingQuality = UU_CAD.CADViewportControl.CADRenderingQuality.Normal
+        Me.CadViewport.RenderingQuality = UU_CAD.CADViewportControl.CADRenderingQuality.MediumQuality
         Me.CadViewport.SelectionMode = False
         Me.CadViewport.ShowBackfaceAsGray = False
         Me.CadViewport.ShowEdges = True

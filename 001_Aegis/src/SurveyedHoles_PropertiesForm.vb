@@ -105,7 +105,7 @@ Public Class SurveyedHoles_PropertiesForm
         If e.GridPanel.SelectedRowCount = 1 Then
             ' The row's DataItem is the SurveyedHoleData taken from _BindingList, so the contents
             ' come from the data object rather than from the hidden column.
-            RichTextBoxEx1.Text = DirectCast(CType(e.GridPanel.SelectedRows.Cast(Of Object)(0), DevComponents.DotNetBar.SuperGrid.GridRow).DataItem, SurveyedHoleData).FileContents
+            RichTextBoxEx1.Text = DirectCast(CType(e.GridPanel.SelectedRows.Cast(Of Object)()(0), DevComponents.DotNetBar.SuperGrid.GridRow).DataItem, SurveyedHoleData).FileContents
             RichTextBoxEx1.Update()
         End If
     End Sub

@@ -595,6 +595,76 @@ Public MustInherit Class TableHeader
 
 #End Region
 
+#Region "Reading Table Header from File"
+
+   ''' <summary>
+   ''' A column with the defaults: values rounded to the nearest hundredth, header and values
+   ''' centred, no unit postfix, visible.
+   ''' </summary>
+   Protected Sub New()
+      _roundingProvider = New Rounding(Rounding.RoundingOptions.RoundToNearest, 0.01)
+      _headerFormat = New Drawing.StringFormat() With {.Alignment = Drawing.StringAlignment.Center}
+      _columnFormat = New Drawing.StringFormat() With {.Alignment = Drawing.StringAlignment.Center}
+      _headerText = String.Empty
+      _Tag = String.Empty
+      _prefix = String.Empty
+   End Sub
+
+   ''' <summary>A column read back from the stream, as WriteVersion wrote it.</summary>
+   Protected Sub New(inputStream As Stream)
+      Me.New()
+      ReadVersion(inputStream)
+   End Sub
+
+   ''' <summary>
+   ''' Reads the version number, then each block up to that version, in the order WriteVersion
+   ''' writes them. The reader is not disposed, so the stream stays open for the next column.
+   ''' </summary>
+   Protected Function ReadVersion(inputStream As Stream) As Integer
+      Dim stream As New BinaryReader(inputStream)
+      Dim version As Integer = stream.ReadInt32()
+
+      If version >= 1 Then
+         Me._roundingProvider = New Rounding(CType(stream.ReadInt32(), Rounding.RoundingOptions), stream.ReadDouble())
+         Me._Units = CType(stream.ReadInt32(), UnitType)
+         Me._headerText = stream.ReadString()
+         Me._headerFormat.Alignment = CType(stream.ReadInt32(), Drawing.StringAlignment)
+         Me._columnFormat.Alignment = CType(stream.ReadInt32(), Drawing.StringAlignment)
+         Me._minimumSize = stream.ReadSingle()
+         Me._unitPostfix = CType(stream.ReadInt32(), PostfixOptions)
+         Me._value = stream.ReadInt32()
+      End If
+
+      If version >= 2 Then
+         Me._Tag = stream.ReadString()
+      End If
+
+      If version >= 3 Then
+         Me._startingHole = CType(stream.ReadInt32(), StartingHolePosition)
+         Me._startingRotatinAngle = stream.ReadDouble()
+      End If
+
+      If version >= 4 Then
+         Me._alphabetical = stream.ReadBoolean()
+         Me._reverse_sequence = stream.ReadBoolean()
+      End If
+
+      If version >= 5 Then
+         Me._totalMethod = CType(stream.ReadInt32(), TotalOptions)
+      End If
+
+      If version >= 6 Then
+         Me._prefix = stream.ReadString()
+      End If
+
+      If version >= 7 Then
+         Me._Visible = stream.ReadBoolean()
+      End If
+
+      Return version
+   End Function
+#End Region
+
 #Region "Writing Table Header to File"
 
    ''' <summary>

@@ -323,7 +323,6 @@ End Class
 
 Partial Public Class TableItemRow
     Sub New(data As List(Of Object))
-        Me.New()
         Me.Data = data
     End Sub
     Sub New(data As List(Of Object), rowObject As Object)

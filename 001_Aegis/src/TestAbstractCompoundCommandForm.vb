@@ -102,6 +102,15 @@ Public Class TestAbstractCompoundCommandForm
     Partial Private Class CreateAUCCNumberAndConductorsCommandViewModel
         Inherits AbstractOkApplyCancelViewModel
 
+        ''' <summary>The test runs the form offers, in the order of its list (the list's index is the value).</summary>
+        Public Enum CreateAUCCNumberAndConductorsCommandSelectedTestingParameters
+            Test_1_All_succeed
+            Test_2_Undo_fails_but_cancels
+            Test_3_Execute_fails_but_cancels
+            Test_4_BoTH_FAIL_AND_CANCEL
+            Test_5_Undo_fails_but_does_not_cancel
+        End Enum
+
         Private _decimal_value As Double
         Private _previous_decimal_value As Double
         Public Const PROP_DECIMAL_VALUE As String = "DecimalValue"

@@ -37,6 +37,21 @@ Public Class TimingManagerController
     Public Const PI_UNDOABLE_ACTIONS_AVAILABLE As String = "UndoableActionsAvailable"
     Private _redoable_actions_available As Boolean
     Public Const PI_REDOABLE_ACTIONS_AVAILABLE As String = "RedoableActionsAvailable"
+
+    ''' <summary>
+    ''' The timing manager of the project given, on the settings given: the grid's column flags and
+    ''' timing mode start from the grid settings and follow their later changes.
+    ''' </summary>
+    Public Sub New(settings As TimingManagerSettings, project As Project)
+        _parent_project = project
+        _settings = settings
+        If _settings IsNot Nothing AndAlso _settings.GridSettings IsNot Nothing Then
+            _show_hole_length_column = _settings.GridSettings.ShowHoleLengthColumn
+            _show_charge_length_column = _settings.GridSettings.ShowChargeLengthColumn
+            _show_slot_column = _settings.GridSettings.ShowSlotHoleColumn
+            AddHandler _settings.GridSettings.PropertyChanged, AddressOf GridSettingsPropertyChangedHandler
+        End If
+    End Sub
 #End Region
 
 #Region "Properties"

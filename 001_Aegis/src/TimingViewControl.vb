@@ -145,7 +145,7 @@ Public Class TimingViewControl
         ' btn_ringset carries two bindings, so its bindings are cleared once here rather than
         ' between the two Add calls.
         btn_ringset.DataBindings.Clear()
-        btn_ringset.DataBindings.Add(New Binding(NameOf(btn_ringset.SelectedRingset), Controller, NameOf(Controller.SelectedRingset), True, DataSourceUpdateMode.OnPropertyChanged))
+        btn_ringset.DataBindings.Add(New Binding(NameOf(btn_ringset.SelectedItem), Controller, NameOf(Controller.SelectedRingset), True, DataSourceUpdateMode.OnPropertyChanged))
         btn_ringset.DataBindings.Add(New Binding(NameOf(btn_ringset.Items), Controller, NameOf(Controller.Ringsets), True, DataSourceUpdateMode.OnPropertyChanged))
 
         AddHandler Me.btn_cm_measure.Click, New System.EventHandler(AddressOf Me.MeasuringToolClick)

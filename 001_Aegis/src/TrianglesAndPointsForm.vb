@@ -4,6 +4,13 @@ Imports UUBase.Common.Math.Geometry
 Public Class TrianglesAndPointsForm
 
     Private _mesh As AegisMesh
+
+    ''' <summary>The points of the mesh, one line each.</summary>
+    Public Sub New(globalSettings As GlobalSettings, mesh As AegisMesh)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _mesh = mesh
+    End Sub
     ''' <summary>
     ''' _mesh must be assigned before Load runs.
     ''' </summary>

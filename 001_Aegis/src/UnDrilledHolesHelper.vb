@@ -158,6 +158,12 @@ Public Class UnDrilledHolesHelper
 #Region "Properties"
 
 		Dim _hole As Hole
+
+		''' <summary>The row of the hole given.</summary>
+		Public Sub New(hole As Hole)
+			_hole = hole
+		End Sub
+
 		ReadOnly Property Hole() As Hole
 			Get
 				Return _hole

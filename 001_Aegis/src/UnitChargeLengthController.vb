@@ -9,6 +9,19 @@ Public Class UnitChargeLengthController
     Inherits AbstractCalculatorController
     Public Shared Title As String = My.Resources.UI_Strings.str_Unit_Charge
 
+    Public Sub New()
+    End Sub
+
+    ''' <summary>The calculator as a saved workbook kept it.</summary>
+    Public Sub New(holeDiameter As Double, burden As Double, explosive As Explosive, rock As Rock, comments As String, name As String)
+        Me.HoleDiameter = holeDiameter
+        Me.Burden = burden
+        Me.SelectedExplosive = explosive
+        Me.SelectedRock = rock
+        Me.Comments = comments
+        Me.Name = name
+    End Sub
+
     Private _holeDiameter As Double
     Public Const PI_HOLE_DIAMETER As String = "HoleDiameter"
 

@@ -60,7 +60,7 @@ Public Class VODCurveDefinitionController
         m_charge_diameters = charge_diameters
         ' Both subscriptions hold a reference to this controller for as long as the manager and
         ' the list hold their handlers.
-        AddHandler m_best_fit_manager.BestFitUpdated, AddressOf OnBestFitUpdated
+        AddHandler m_best_fit_manager.BestFitCalculated, AddressOf OnBestFitUpdated
 
         AddHandler m_charge_diameters.ListChanged, AddressOf OnChargeDiametersUpdated
     End Sub

@@ -176,16 +176,16 @@ Public Class VODParametersForm
             dui_critical_diameter.DataBindings.Clear()
             ' With OnValidation, the parameter is written only when the input validates (typically
             ' on losing focus), not on every keystroke.
-            dui_critical_diameter.DataBindings.Add(New Binding(AegisXML.PARAMETER_VALUE_DOUBLE, .VODParameters, AegisXML.PARAMETER_CRITICAL_DIAMETER, True, DataSourceUpdateMode.OnValidation))
+            dui_critical_diameter.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, .VODParameters, NameOf(VODParameters.CriticalDiameter), True, DataSourceUpdateMode.OnValidation))
 
             dui_ideal_diameter.DataBindings.Clear()
-            dui_ideal_diameter.DataBindings.Add(New Binding(AegisXML.PARAMETER_VALUE_DOUBLE, .VODParameters, AegisXML.PARAMETER_IDEAL_DIAMETER, True, DataSourceUpdateMode.OnValidation))
+            dui_ideal_diameter.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, .VODParameters, NameOf(VODParameters.IdealDiameter), True, DataSourceUpdateMode.OnValidation))
 
             dui_critical_velocity.DataBindings.Clear()
-            dui_critical_velocity.DataBindings.Add(New Binding(AegisXML.PARAMETER_VALUE_DOUBLE, .VODParameters, AegisXML.PARAMETER_CRITICAL_VELOCITY, True, DataSourceUpdateMode.OnValidation))
+            dui_critical_velocity.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, .VODParameters, NameOf(VODParameters.CriticalVelocity), True, DataSourceUpdateMode.OnValidation))
 
             dui_ideal_velocity.DataBindings.Clear()
-            dui_ideal_velocity.DataBindings.Add(New Binding(AegisXML.PARAMETER_VALUE_DOUBLE, .VODParameters, AegisXML.PARAMETER_IDEAL_VELOCITY, True, DataSourceUpdateMode.OnValidation))
+            dui_ideal_velocity.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, .VODParameters, NameOf(VODParameters.IdealVelocity), True, DataSourceUpdateMode.OnValidation))
         End With
     End Sub
 
@@ -204,7 +204,7 @@ Public Class VODParametersForm
         ParametersGrid.VODParameters = Controller.VODParameters
         ' There is no Clear before Add, so this must run once; a second binding on the same
         ' property throws. OnPropertyChanged pushes each change at once.
-        ParametersGrid.DataBindings.Add(New Binding(AegisXML.PARAMETER_BEST_FIT_MANAGER, Controller.BestFitManager, AegisXML.PARAMETER_BEST_FIT_MANAGER, True, DataSourceUpdateMode.OnPropertyChanged))
+        ParametersGrid.DataBindings.Add(New Binding(NameOf(VODParametersGrid.BestFitParameters), Controller.BestFitManager, VODBestFitManager.PI_BEST_FIT_PARAMETERS, True, DataSourceUpdateMode.OnPropertyChanged))
     End Sub
 #End Region
 
@@ -519,6 +519,10 @@ Public Class VODParametersForm
             Inherits System.EventArgs
 
             Private _ButtonCell As SuperGrid.GridCell
+
+            Public Sub New(buttonCell As SuperGrid.GridCell)
+                _ButtonCell = buttonCell
+            End Sub
 
             Public Property ButtonCell() As SuperGrid.GridCell
                 Get

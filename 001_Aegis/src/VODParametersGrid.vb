@@ -47,7 +47,7 @@ Public Class VODParametersGrid
             .NullString = "",
             .DataPropertyName = "Value"}
 
-        Col_BestFitValue = New StromaSuperGrid.Columns.ColumnDouble(My.Resources.UI_Strings.str_Best_Fit_Values) With {
+        Col_BestFitValue = New CalteNor.StromaSuperGrid.Columns.ColumnDouble(My.Resources.UI_Strings.str_Best_Fit_Values) With {
             .RoundingProvider = New UUBase.Common.Math.Rounding(Rounding.RoundingOptions.RoundToNearest, 0.01),
             .ReadOnly = True,
             .Visible = m_ShowBestFitColumn,
@@ -522,6 +522,16 @@ Public Class VODParametersGrid
         Private m_Converter As UUBase.Common.Math.Units.UnitConverter
         Private m_DisplayUnits As Boolean
         Private m_Increment As Double
+
+        ''' <summary>A row of the grid: its parameter, its value and best-fit value (base units), the step of its spin and its converter (Nothing for a plain number).</summary>
+        Public Sub New(parameterName As String, baseValue As Double, bestFitValue As Double, displayBaseUnits As Boolean, increment As Double, converter As UUBase.Common.Math.Units.UnitConverter)
+            m_ParameterName = parameterName
+            m_BaseValue = baseValue
+            m_BestFitValue = bestFitValue
+            m_DisplayUnits = displayBaseUnits
+            m_Increment = increment
+            m_Converter = converter
+        End Sub
 
         Public Sub ResetValues()
             m_BaseValue = Double.NaN

@@ -22,7 +22,8 @@ Public Class VODPatternCalculatorController
     ''' </summary>
     ''' <param name="explosive">The explosive to be calculated.</param>
     Public Sub New(explosive As Explosive)
-        MyBase.New(explosive)
+        MyBase.New()
+        Me.Explosive = explosive
     End Sub
 
 #End Region
@@ -65,7 +66,7 @@ Public Class VODPatternCalculatorController
         ' These three lines read _SampleVelocity, so SampleVelocity must be assigned first.
         ' Otherwise they would work from the previous pass's velocity.
         ReactionExtent = Explosive.CalculateReactionExtent(_SampleVelocity)
-        DetonationPressureDesign = BoreHoleCalculations.IntrinsicDetonationPressureCalculation(Explosive.LoadedDensity, _SampleVelocity)
+        DetonationPressureDesign = UUBase.Common.Core.Calculations.ExplosiveCalculations.CalculateDetonationPressure(Explosive.LoadedDensity, _SampleVelocity)
         BulkInternalEnergyDesign = Explosive.CalculateBulkInternalEnergy(_SampleVelocity)
         MaximumDiameterVOD = Math.Max(Explosive.GetVOD(IdealDiameter), 0)
         DetonationPressureMaxVelocity = Explosive.IdealDiameterDetonationPressure

@@ -62,7 +62,7 @@ Public Class WorkbookInfoController
     End Property
     Public Sub WorkbookPropertyChangedHandler(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs)
         ' A new file header can change all five values, so each one is raised.
-        If e.PropertyName = SolutionWorkbook.PI_CURRENT_WORKBOOK_FILE_HEADER Then
+        If e.PropertyName = BreakWorkbook.PI_CURRENT_WORKBOOK_FILE_HEADER Then
             OnPropertyChanged(PI_IS_WORKBOOK_SAVED)
             OnPropertyChanged(PI_FULL_PATH)
             OnPropertyChanged(PI_CREATED_BY)

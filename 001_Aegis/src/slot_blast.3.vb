@@ -91,7 +91,7 @@ Partial Public Class slot_blast
                 ' enforces the minimum.
                 If end_of_charge <= minimum_charge_length Then Continue For
 
-                Dim charge As New Charge(PolylineExtensions.CloneSection(h.Polyline, start_of_charge, end_of_charge), explosive, h.Radius)
+                Dim charge As New Charge(h.Polyline.CloneSection(start_of_charge, end_of_charge), explosive, h.Radius)
 
                 ' -1 marks a charge not yet in any blast. CreateBlast claims only charges with
                 ' this value.
@@ -212,7 +212,7 @@ Partial Public Class slot_blast
 
                 If end_of_charge > minimum_charge_length Then
 
-                    charge = New Charge(PolylineExtensions.CloneSection(hole.Polyline, minimum_collar, end_of_charge), explosive, hole.Radius)
+                    charge = New Charge(hole.Polyline.CloneSection(minimum_collar, end_of_charge), explosive, hole.Radius)
 
                     If charge.length >= minimum_charge_length Then
 
@@ -309,7 +309,7 @@ Partial Public Class slot_blast
             blast = CreateBlast(holes, slots)
 
             Dim hole_segments As List(Of LineSegment) = GetChargeSegments(holes, blast.Index)
-            slot_segments = ots(slots, blast.Index)
+            slot_segments = getLineSegments(slots, blast.Index)
             all_segments = New List(Of LineSegment)
 
             If hole_segments IsNot Nothing AndAlso hole_segments.Count > 0 Then all_segments.AddRange(hole_segments)
@@ -325,7 +325,7 @@ Partial Public Class slot_blast
         ' Abs keeps the reported volume positive whatever the mesh's orientation.
         Dim vol As Double = Math.Abs(m.Volume)
         ' Tonnes are volume × rock_density, and cost is tonnes × conditioning_cost.
-        otk(String.Format(k.agb.awqd(36464), blast.Id, vol, vol * rock_density, Math.Abs(vol * rock_density * conditioning_cost)))
+        LogWrite(String.Format(k.agb.awqd(36464), blast.Id, vol, vol * rock_density, Math.Abs(vol * rock_density * conditioning_cost)))
 
         Return blast
 
@@ -347,7 +347,7 @@ Partial Public Class slot_blast
             blast = CreateBlast(holes, slots)
 
             Dim hole_segments As List(Of LineSegment) = GetChargeSegments(holes, blast.Index)
-            slot_segments = ots(slots, blast.Index)
+            slot_segments = getLineSegments(slots, blast.Index)
             all_segments = New List(Of LineSegment)
 
             If hole_segments IsNot Nothing AndAlso hole_segments.Count > 0 Then all_segments.AddRange(hole_segments)
@@ -362,7 +362,7 @@ Partial Public Class slot_blast
 
         Dim vol As Double = Math.Abs(m.Volume)
         ' This report uses volume × shortfall_as_percent, not tonnes.
-        otk(String.Format(k.agb.awqd(36468), blast.Id, vol, vol * rock_density, Math.Abs(vol * shortfall_as_percent)))
+        LogWrite(String.Format(k.agb.awqd(36468), blast.Id, vol, vol * rock_density, Math.Abs(vol * shortfall_as_percent)))
 
         Return blast
 
@@ -398,8 +398,8 @@ Partial Public Class slot_blast
             ClearCharges(holes, slots, False)
             ChargeHoles(explosive, primer, detonator, holes, slots, plug_distance, from_collar_depth, minimum_charge_length, stemming, False)
 
-            Dim charge_segments = ots(holes, False)
-            Dim bottom_charge_segments = ots(slots, False)
+            Dim charge_segments = getLineSegments(holes, False)
+            Dim bottom_charge_segments = getLineSegments(slots, False)
             Dim all_segments = New List(Of LineSegment)
             If charge_segments IsNot Nothing AndAlso charge_segments.Count > 0 Then all_segments.AddRange(charge_segments)
             If bottom_charge_segments IsNot Nothing AndAlso bottom_charge_segments.Count > 0 Then all_segments.AddRange(bottom_charge_segments)
@@ -418,13 +418,13 @@ Partial Public Class slot_blast
             ' shortfall_as_percent 0.9 gives 900.
             Dim current_cost As Double = shortfall_as_percent * result_tonnes
 
-            otk(String.Format(k.agb.awqd(36472), i, from_collar_depth, to_collar_depth, result_tonnes, result_volume, current_cost))
+            LogWrite(String.Format(k.agb.awqd(36472), i, from_collar_depth, to_collar_depth, result_tonnes, result_volume, current_cost))
 
             ' The loop stops on the first step that lands within tolerance or falls below target.
             ' It never steps back, and the charges from the last step stay on the holes with
             ' BlastId -1.
             If Math.Abs(current_cost - target_tonnes) <= tolerance Then
-                otk(k.agb.awqd(36476))
+                LogWrite(k.agb.awqd(36476))
                 Return
             ElseIf current_cost > target_tonnes Then
 
@@ -436,7 +436,7 @@ Partial Public Class slot_blast
 
                 from_collar_depth += step_size
             Else
-                otk(k.agb.awqd(36480))
+                LogWrite(k.agb.awqd(36480))
                 Return
             End If
 

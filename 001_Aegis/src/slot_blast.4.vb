@@ -34,7 +34,7 @@ Partial Public Class slot_blast
         Dim ls As New List(Of LineSegment)
         Dim l As List(Of LineSegment)
         For Each h As Hole In holeList
-            l = getLineSegments(h, [drop])
+            l = GetChargeSegments(h, [drop])
             If l IsNot Nothing AndAlso l.Count > 0 Then
                 ls.AddRange(l)
             End If
@@ -49,7 +49,7 @@ Partial Public Class slot_blast
         Dim l As List(Of LineSegment)
         For Each s As Slot In slotList
             For Each h As Hole In s.Holes
-                l = getLineSegments(h, [drop])
+                l = GetChargeSegments(h, [drop])
                 If l IsNot Nothing AndAlso l.Count > 0 Then
                     ls.AddRange(l)
                 End If
@@ -65,7 +65,7 @@ Partial Public Class slot_blast
         Dim l As List(Of LineSegment)
         For Each s As Slot In slotList
             For Each h As Hole In s.Holes
-                l = getLineSegments(h, n)
+                l = GetChargeSegments(h, n)
                 If l IsNot Nothing AndAlso l.Count > 0 Then
                     ls.AddRange(l)
                 End If
@@ -156,7 +156,7 @@ Partial Public Class slot_blast
                     If n IsNot Nothing Then
                         cr = GetMeshColor()
                         v = getVolumeFromSelection(ScenariosTree.GetSelectedHoles(), ScenariosTree.GetSelectedSlots(), r, d, n, c, cr)
-                        ldbg(String.Format(My.Resources.UI_Strings.msg_Charge_Volume_in_cubiesm, v))
+                        LogWrite(String.Format(My.Resources.UI_Strings.msg_Charge_Volume_in_cubiesm, v))
                     End If
                 End If
             End If
@@ -207,13 +207,13 @@ Partial Public Class slot_blast
         Dim dtt As Double
 #End Region
 
-        ldbg(My.Resources.UI_Strings.msg_Per_Hole_Volume_cbm)
-        ldbg(String.Format(My.Resources.UI_Strings.msg_Average_Catalogue_VOD_mps, balls))
-        ldbg(String.Format(My.Resources.UI_Strings.msg_Column_Delta_sec, VOD))
-        ldbg(String.Format("", dt))
-        ldbg("")
-        ldbg(My.Resources.UI_Strings.msg_Top_of_Collar_Calculations)
-        ldbg(String.Format(My.Resources.UI_Strings.subheaders_column_Cumulative_Volume_Column_Column, balls, "", "", ""))
+        LogWrite(My.Resources.UI_Strings.msg_Per_Hole_Volume_cbm)
+        LogWrite(String.Format(My.Resources.UI_Strings.msg_Average_Catalogue_VOD_mps, balls))
+        LogWrite(String.Format(My.Resources.UI_Strings.msg_Column_Delta_sec, VOD))
+        LogWrite(String.Format("", dt))
+        LogWrite("")
+        LogWrite(My.Resources.UI_Strings.msg_Top_of_Collar_Calculations)
+        LogWrite(String.Format(My.Resources.UI_Strings.subheaders_column_Cumulative_Volume_Column_Column, balls, "", "", ""))
 
         dblVolumeSum = balls
 
@@ -229,7 +229,7 @@ Partial Public Class slot_blast
             dblVolumeSum += vnew
             dtt = vnew * VOD
 
-            ldbg(String.Format(My.Resources.UI_Strings.subvalues_ID_Column_Volume_Column_Column_Column, bl.Id, vnew, dblVolumeSum, dtt, dblVolumeSum - dtt))
+            LogWrite(String.Format(My.Resources.UI_Strings.subvalues_ID_Column_Volume_Column_Column_Column, bl.Id, vnew, dblVolumeSum, dtt, dblVolumeSum - dtt))
         Next
     End Sub
 #End Region

@@ -21,6 +21,17 @@ Partial Public Class slot_blast
 
     Private selectedScenario As Scenario
 
+    ''' <summary>
+    ''' The slot-blast tool on the active project: its explosives, primers and detonators listed,
+    ''' blasts drawn in the view port given.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, viewport As UU_CAD.CADViewportControl)
+        InitializeComponent()
+        _global = globalSettings
+        _viewport = viewport
+        PopulateData(globalSettings.ActiveProject)
+    End Sub
+
     Private Sub PopulateData(activeProject As Project)
         ' ActiveScenario and its ActiveRingSet must be set before this runs, because their ID goes
         ' into the title.
@@ -79,17 +90,17 @@ Partial Public Class slot_blast
     Private Sub SlotBlast(ByVal sender As Object, ByVal e As EventArgs) Handles AddChargesButton.Click
         ' ValidateInputs passing does not guarantee every value, so each getter below is still
         ' checked.
-        If Not ValidateInputs() Then Return
-        Dim selectedExplosive = GetSelectedExplosive()
-        Dim selectedPrimer = GetSelectedPrimer()
-        Dim selectedDetonator = GetSelectedDetonator()
-        Dim chargeCollar = GetChargeCollarLength()
+        If Not (IsExplosiveSelected() AndAlso IsPrimerSelected() AndAlso IsDetonatorSelected()) Then Return
+        Dim selectedExplosive = GetExplosive()
+        Dim selectedPrimer = GetPrimer()
+        Dim selectedDetonator = GetDetonator()
+        Dim chargeCollar = GetChargeCollarFromTextbox()
         If Not chargeCollar.HasValue Then Return
-        Dim swellFactor = GetSwellFactor()
+        Dim swellFactor = GetSwellFactorFromTextbox()
         If Not swellFactor.HasValue Then Return
-        Dim plugDistance = GetPlugDistance()
+        Dim plugDistance = GetPlugDistanceFromTextbox()
         If Not plugDistance.HasValue Then Return
-        Dim resultion = GetGlobalResolution()
+        Dim resultion = GetForwardFlyerResolutionFromTextbox()
         If Not resultion.HasValue Then Return
 
         Dim selectedHoles = ScenariosTree.GetSelectedHoles()
@@ -111,22 +122,22 @@ Partial Public Class slot_blast
     ''' CreateNewBlast, so the blast list and the log stay unchanged.
     ''' </summary>
     Private Sub AddSelectedBlast(ByVal sender As Object, ByVal e As EventArgs) Handles CreateBlastAndIsosurfaceButton.Click
-        If Not ValidateInputs() Then Return
-        Dim selectedExplosive = GetSelectedExplosive()
-        Dim selectedPrimer = GetSelectedPrimer()
-        Dim selectedDetonator = GetSelectedDetonator()
-        Dim chargeCollar = GetChargeCollarLength()
+        If Not (IsExplosiveSelected() AndAlso IsPrimerSelected() AndAlso IsDetonatorSelected()) Then Return
+        Dim selectedExplosive = GetExplosive()
+        Dim selectedPrimer = GetPrimer()
+        Dim selectedDetonator = GetDetonator()
+        Dim chargeCollar = GetChargeCollarFromTextbox()
         If Not chargeCollar.HasValue Then Return
-        Dim swellFactor = GetSwellFactor()
+        Dim swellFactor = GetSwellFactorFromTextbox()
         If Not swellFactor.HasValue Then Return
-        Dim plugDistance = GetPlugDistance()
+        Dim plugDistance = GetPlugDistanceFromTextbox()
         If Not plugDistance.HasValue Then Return
-        Dim resultion = GetGlobalResolution()
+        Dim resultion = GetForwardFlyerResolutionFromTextbox()
         If Not resultion.HasValue Then Return
         ' The powder factor goes to CreateNewBlast as returned, without a HasValue check, unlike
         ' the inputs around it.
         Dim blastPowderFactor = GetPowderFactor()
-        Dim minimumChargeLength = GetMinimumChargeLength()
+        Dim minimumChargeLength = GetMinimumChargeLengthFromTextbox()
         If Not minimumChargeLength.HasValue Then Return
         Dim delay = GetTimeDelay()
         If Not delay.HasValue Then Return
@@ -134,9 +145,9 @@ Partial Public Class slot_blast
         If Not gamma.HasValue Then Return
         Dim productive = GetChargeProductive()
         If Not productive.HasValue Then Return
-        Dim stemming = GetStemmingLength()
+        Dim stemming = GetStemmingFromTextbox()
         If Not stemming.HasValue Then Return
-        Dim color = GetColor()
+        Dim color = GetBlastColor()
         Dim selectedHoles = ScenariosTree.GetSelectedHoles()
         Dim selectedSlots = ScenariosTree.GetSelectedSlots()
         Dim newBlast = CreateNewBlast(selectedExplosive,
@@ -162,7 +173,7 @@ Partial Public Class slot_blast
         ' never negative. For example, 120 m³ with gamma 2.7 logs 324 t.
         Dim volumeBlast = Math.Abs(newBlast.BreakMesh.Volume)
 
-        LogToTextBox(String.Format(My.Resources.Dialog_Blast,
+        LogWrite(String.Format(My.Resources.Dialog_Blast,
                                    newBlast.Id,
                                    volumeBlast,
                                    If(gamma Is Nothing, Nothing, volumeBlast * gamma)))
@@ -170,7 +181,7 @@ Partial Public Class slot_blast
         Dim powderFactor = GetPowderFactor()
 
         ' The powder factor gets its own log line after the volume and tonnage line.
-        LogToTextBox(String.Format(My.Resources.Dialog_Blast_PF, powderFactor))
+        LogWrite(String.Format(My.Resources.Dialog_Blast_PF, powderFactor))
     End Sub
 
 End Class

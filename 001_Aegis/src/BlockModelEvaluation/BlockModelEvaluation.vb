@@ -33,6 +33,14 @@ Namespace BlockModelEvaluation
 
 #Region "Constructors"
 
+		''' <summary>
+		''' The evaluation of meshes assigned to rings: the results grouped by ring, each ring in its
+		''' colour (black when it has none), all shown.
+		''' </summary>
+		Public Sub New(results As Dictionary(Of MeshResults, UUBase.Common.Core.Ring), colors As Dictionary(Of UUBase.Common.Core.Ring, Color))
+			Me.New(results.GroupBy(Function(kvp) kvp.Value).Select(Function(g) New RingMeshResults(g.Key, If(colors.ContainsKey(g.Key), colors(g.Key), Color.Black), g.Select(Function(kvp) kvp.Key).ToList(), True)).ToList(), String.Empty, True)
+		End Sub
+
 		Public Sub New(ring_assignments As List(Of RingMeshResults), name As String, visible As Boolean)
 			m_Evaluations = ring_assignments
 			m_Name = name
@@ -161,6 +169,16 @@ Namespace BlockModelEvaluation
 
 #Region "IClonable Members"
 
+		''' <summary>The evaluation as JSON: its data package written with every value.</summary>
+		Public Shared Function Serialize(evaluation As BlockModelEvaluationRings) As String
+			Return UUBase.Common.Serialization.JSONHelper.Serialize(Global.Aegis.Serialization.BlockModelEvaluationRingsDP.GetDataPackage(evaluation), UUBase.Common.Serialization.JSONHelper.DefaultJSONSerializationSettingsDefaultAndNullValues())
+		End Function
+
+		''' <summary>The evaluation read back from Serialize's JSON, attached to the scenario.</summary>
+		Public Shared Function Deserialize(json As String, scenario As Scenario) As BlockModelEvaluationRings
+			Return Global.Aegis.Serialization.BlockModelEvaluationRingsDP.LoadFromDataPackage(UUBase.Common.Serialization.JSONHelper.Deserialize(Of Global.Aegis.Serialization.BlockModelEvaluationRingsDP)(json), scenario)
+		End Function
+
 		Public Overloads Function Clone(Optional scenario As Scenario = Nothing) As BlockModelEvaluationRings
 			' The copy is built by a Serialize/Deserialize round trip. It is attached to the given
 			' scenario, or to this one's parent when none is given.
@@ -182,6 +200,18 @@ Namespace BlockModelEvaluation
 	''' </summary>
 	Partial Public Class EvaluationManager
 		Inherits System.ComponentModel.BackgroundWorker
+
+		''' <summary>An evaluation against the block model file, working in the given folder; it can be cancelled.</summary>
+		Public Sub New(blockModelPath As String, workingFolder As String)
+			Me.BlockModelPath = blockModelPath
+			Me.WorkingFolder = workingFolder
+			Me.WorkerSupportsCancellation = True
+		End Sub
+
+		''' <summary>Stops the evaluator's process if it still runs.</summary>
+		Private Shared Sub KillProcess(proc As Process)
+			If Not proc.HasExited Then proc.Kill()
+		End Sub
 
 		Private Shared _logger As ILogger ' ao 5219
 		Private Shared ReadOnly Property Logger() As ILogger

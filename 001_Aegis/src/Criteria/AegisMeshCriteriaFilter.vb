@@ -7,6 +7,13 @@ Public Module AegisMeshCriteriaFilter
         Public Property AssociatedWireframe As AegisMesh
         Public Property Type As AegisMesh.MeshType
         Public Property Tags As String
+
+        ''' <summary>What a criteria string may test of the mesh: its type and its descriptive tags (comma-separated).</summary>
+        Public Sub New(mesh As AegisMesh)
+            AssociatedWireframe = mesh
+            Type = mesh.Type
+            Tags = If(mesh.DescriptiveTags Is Nothing, String.Empty, String.Join(",", mesh.DescriptiveTags))
+        End Sub
     End Class
 
     ''' <summary>

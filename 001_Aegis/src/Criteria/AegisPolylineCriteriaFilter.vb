@@ -62,6 +62,15 @@ Public Module AegisPolylineCriteriaFilter
         Public Property Name As String
         Public Property GroupName As String
         Public Property Length As Double
+
+        ''' <summary>What a criteria string may test of the path: its tags (comma-separated), name (Id), group and length.</summary>
+        Public Sub New(path As AegisPath)
+            Polyline = path
+            Tags = If(path.DescriptiveTags Is Nothing, String.Empty, String.Join(",", path.DescriptiveTags))
+            Name = path.Id
+            GroupName = path.GroupName
+            Length = path.length()
+        End Sub
     End Class
 
     ''' <summary>

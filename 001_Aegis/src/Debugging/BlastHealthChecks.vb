@@ -38,7 +38,7 @@ Public Module BlastHealthChecks
 		sb.AppendLine()
 
 		For Each charge As Charge In blast.Charges
-			If charge IsNot Nothing AndAlso charge.isInBlast(blast.Index, True) AndAlso charge.primingPoints IsNot Nothing Then
+			If charge IsNot Nothing AndAlso charge.BlastId = blast.Index AndAlso charge.primingPoints IsNot Nothing Then
 
 				' One-based position of the charge in its hole, e.g. the third charge gives 3; -1
 				' when the charge has no hole.

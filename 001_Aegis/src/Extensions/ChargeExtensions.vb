@@ -186,7 +186,7 @@ Public Module ChargeExtensions
                     End Select
                     ' Positions falling outside the charge are dropped without notice.
                     If pos <= charge.length AndAlso pos >= 0 Then
-                        newPoint = PrimingPointFactory.CreateSimplePrimingPoint(pos, charge, rule.Primer, rule.Detonator)
+                        newPoint = New PrimingPoint(pos, charge, rule.Primer, rule.Detonator, 1, 1)
                         charge.primingPoints.Add(newPoint)
                         ' Every added point notifies the ring entity that primers changed.
                         re.PrimersManuallyChanged()

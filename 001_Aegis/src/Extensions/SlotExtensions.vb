@@ -50,7 +50,7 @@ Namespace Extensions
             If slot Is Nothing Then
                 ' A missing slot is an error here, unlike in GetAverageSlotHoleAngle, which
                 ' returns NaN.
-                Throw New Exception(Localizer.msg_unexpected_fss_error)
+                Throw New Exception(My.Resources.UI_Strings.msg_unexpected_fss_error)
             End If
 
             ' The loop stops at the first hole in a blast. A slot with no holes gives False.
@@ -66,7 +66,7 @@ Namespace Extensions
         <Extension()>
         Public Function IsInBlast(slot As Slot, blast_id As Integer) As Boolean
             If slot Is Nothing Then
-                Throw New Exception(Localizer.msg_unexpected_fss_error)
+                Throw New Exception(My.Resources.UI_Strings.msg_unexpected_fss_error)
             End If
 
             For Each hole As Hole In slot.Holes

@@ -10,6 +10,16 @@ Public Class LansarenUploadWizard
     Private WithEvents _controller As LansarenUploadController
     Private _cts As CancellationTokenSource
 
+    ''' <summary>The upload of the ring set's rings: sign in, choose the site and rings, upload.</summary>
+    Public Sub New(ringSet As RingSet)
+        InitializeComponent()
+        _controller = New LansarenUploadController(ringSet)
+        SetupWizardPages()
+        AddHandler LansarenWizard.FinishButtonClick, AddressOf CancelExport
+        AddHandler LansarenWizard.CancelButtonClick, AddressOf CancelExport
+        AddHandler LansarenWizard.HelpButtonClick, AddressOf LansarenWizardPage_HelpButtonClicked
+    End Sub
+
     ''' <summary>
     ''' With no upload running this closes the form. Otherwise it requests cancellation and keeps
     ''' the button disabled until ExportRings returns.
@@ -26,8 +36,8 @@ Public Class LansarenUploadWizard
 
     Private Sub SetupWizardPages()
         LansarenLoginControl.Initialize(_controller)
-        ExportSelectRingsControl.Initialize(_controller)
-        ExportResultsControl.Initialize(_controller)
+        ExportSelectRingsControl.SetController(_controller)
+        ExportResultsControl.SetController(_controller)
         AddHandler _controller.SelectRingsController.RingsSelected, AddressOf RingSelectRingsController_RingsSelected
     End Sub
 

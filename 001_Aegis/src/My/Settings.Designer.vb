@@ -82,6 +82,73 @@ Namespace My
             End Set
         End Property
 
+        ''' <summary>Colours of the surveyed and planned holes (line, text, fill) in the surveyed-holes import's view.</summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("Red")>
+        Public Property CADSurveyedHoleLineColorNET() As Global.System.Drawing.Color
+            Get
+                Return CType(Me("CADSurveyedHoleLineColorNET"), Global.System.Drawing.Color)
+            End Get
+            Set
+                Me("CADSurveyedHoleLineColorNET") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("Red")>
+        Public Property CADSurveyedHoleTextColorNET() As Global.System.Drawing.Color
+            Get
+                Return CType(Me("CADSurveyedHoleTextColorNET"), Global.System.Drawing.Color)
+            End Get
+            Set
+                Me("CADSurveyedHoleTextColorNET") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("Red")>
+        Public Property CADSurveyedHoleFillColorNET() As Global.System.Drawing.Color
+            Get
+                Return CType(Me("CADSurveyedHoleFillColorNET"), Global.System.Drawing.Color)
+            End Get
+            Set
+                Me("CADSurveyedHoleFillColorNET") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("Blue")>
+        Public Property CADPlannedHoleLineColorNET() As Global.System.Drawing.Color
+            Get
+                Return CType(Me("CADPlannedHoleLineColorNET"), Global.System.Drawing.Color)
+            End Get
+            Set
+                Me("CADPlannedHoleLineColorNET") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("Blue")>
+        Public Property CADPlannedHoleTextColorNET() As Global.System.Drawing.Color
+            Get
+                Return CType(Me("CADPlannedHoleTextColorNET"), Global.System.Drawing.Color)
+            End Get
+            Set
+                Me("CADPlannedHoleTextColorNET") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("Blue")>
+        Public Property CADPlannedHoleFillColorNET() As Global.System.Drawing.Color
+            Get
+                Return CType(Me("CADPlannedHoleFillColorNET"), Global.System.Drawing.Color)
+            End Get
+            Set
+                Me("CADPlannedHoleFillColorNET") = value
+            End Set
+        End Property
+
         ''' <summary>
         ''' Licence levels that let the reports of a ring set (22) or of a blast (66) be exported with them. The
         ''' licence grants them, not a setting: nothing here grants them.

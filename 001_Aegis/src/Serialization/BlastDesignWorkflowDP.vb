@@ -46,7 +46,7 @@ Public Class BlastDesignWorkflowDP : Inherits AbstractMetaDataDP
     End Function
 
     Public Shared Function GetAcceptableTypeNames() As String()
-        Return {GetType(List(Of StopeDP)).ToString}
+        Return {GetType(BlastDesignWorkflowDP).Name}
     End Function
 End Class
 End Namespace

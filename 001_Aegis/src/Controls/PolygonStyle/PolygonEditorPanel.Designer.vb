@@ -39,7 +39,7 @@ Partial Class PolygonEditorPanel
         Me.cp_hatch_color = New CalteNor.CustomColorPickerButton
         Me.cp_bg = New CalteNor.CustomColorPickerButton
         Me.LabelX9 = New DevComponents.DotNetBar.LabelX
-        Me.cb_hatch_style = New Aegis.Controls.PolygonStyle.HatchBitmapComboBox
+        Me.cb_hatch_style = New Aegis.HatchBitmapComboBox
         Me.preview_rms = New Aegis.Controls.PolygonStyle.PolygonStylePreview
         Me.LabelX11 = New DevComponents.DotNetBar.LabelX
         Me.LabelX10 = New DevComponents.DotNetBar.LabelX
@@ -276,7 +276,7 @@ Partial Class PolygonEditorPanel
     Friend WithEvents cp_hatch_color As CalteNor.CustomColorPickerButton
     Friend WithEvents cp_bg As CalteNor.CustomColorPickerButton
     Friend WithEvents LabelX9 As DevComponents.DotNetBar.LabelX
-    Friend WithEvents cb_hatch_style As Aegis.Controls.PolygonStyle.HatchBitmapComboBox
+    Friend WithEvents cb_hatch_style As Aegis.HatchBitmapComboBox
     Friend WithEvents preview_rms As Aegis.Controls.PolygonStyle.PolygonStylePreview
     Friend WithEvents LabelX11 As DevComponents.DotNetBar.LabelX
     Friend WithEvents LabelX10 As DevComponents.DotNetBar.LabelX

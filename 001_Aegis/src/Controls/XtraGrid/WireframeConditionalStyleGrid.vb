@@ -117,6 +117,16 @@ Partial Public Class WireframeConditionalStyleGrid
         RaiseEvent DataChanged(Me, EventArgs.Empty)
     End Sub
 
+    ''' <summary>
+    ''' A press on the re-slice box ticks or clears it at once, without a first click to open
+    ''' the cell's editor; the change then goes through Editor_EditValueChanged like any edit.
+    ''' </summary>
+    Private Sub ReSliceVisibleMouseDown(sender As Object, e As MouseEventArgs)
+        Dim edit = TryCast(sender, DevExpress.XtraEditors.CheckEdit)
+        If edit Is Nothing OrElse e.Button <> MouseButtons.Left Then Return
+        edit.Checked = Not edit.Checked
+    End Sub
+
     Private Sub Editor_EditValueChanged(sender As Object, e As EventArgs)
         ' PostEditor pushes the editor's value into the row on every change, rather than waiting
         ' for focus to leave the cell. The row is committed only when that post succeeds.

@@ -103,7 +103,7 @@ Partial Public Class OreForm4
             sb.AppendFormat(fmt, My.Resources.UI_Strings.str_Poisson_Ratio, Controller.Rock.PoissonsRatio.FormatDecimalWithUnits(dui_poisson_ratio, delimiter, True, False)).AppendLine()
             ' Impedance has no input control on this form, so it is calculated and always labelled
             ' in Pa.
-            sb.AppendFormat(fmt, My.Resources.UI_Strings.str_Impedance, Controller.Rock.CalculateRockImpedance().FormatDecimalWithFullPrecisionAndUnits(My.Resources.UI_Strings.str_Pa, delimiter)).AppendLine()
+            sb.AppendFormat(fmt, My.Resources.UI_Strings.str_Impedance, String.Format("{0}{1}{2}", Controller.Rock.CalculateRockImpedance(), delimiter, My.Resources.UI_Strings.str_Pa)).AppendLine()
 
             With sb
                 .AppendFormat(fmt, My.Resources.UI_Strings.str_Fracture_Index, Controller.Rock.FractureIndex.FormatDecimalWithUnits(dui_facture_index, delimiter, True, False)).AppendLine()

@@ -43,7 +43,7 @@ Partial Public Class HoleRotationRoundingForm
             .DataBindings.Clear()
             ' OnPropertyChanged pushes each edit to the controller at once, so the buttons update
             ' while the user types.
-            .DataBindings.Add(New Binding("Value", Controller, "ExplosiveSpacing", True, DataSourceUpdateMode.OnPropertyChanged))
+            .DataBindings.Add(New Binding("Value", Controller, "ToeSpacing", True, DataSourceUpdateMode.OnPropertyChanged))
         End With
 
         With angletxt_starting_angle
@@ -107,7 +107,7 @@ Partial Public Class HoleRotationRoundingForm
 
     Private Sub HandleControllerOnPropertyChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
         Select Case e.PropertyName
-            Case "StartingAngle", "ExplosiveSpacing", "SelectedRings", "RoundTo", "StartingHole", "StartRoundingFromSlot"
+            Case "StartingAngle", "ToeSpacing", "SelectedRings", "RoundTo", "StartingHole", "StartRoundingFromSlot"
                 Dim isSlot As Boolean = False
                 If Controller.SelectedRings IsNot Nothing Then
                     If Controller.SelectedRings.Count > 0 Then

@@ -14,9 +14,7 @@ Public Class PolylinePropertiesViewModel
 
     Public Sub New(p_asset As AegisPath, pointIsInReport As Boolean)
         _unedited = p_asset
-        ' DirectCast throws InvalidCastException if GetClone returns anything that is not an
-        ' AegisPath.
-        _edited = DirectCast(p_asset.GetClone(), AegisPath)
+        _edited = p_asset.Clone()
         _pointIsInReport = pointIsInReport
     End Sub
 

@@ -79,7 +79,7 @@ Partial Class ExportResultsControl
         Me.UploadCircleProgressBar.AnimationSpeed = 500
         Me.UploadCircleProgressBar.BackColor = System.Drawing.Color.Transparent
         Me.UploadCircleProgressBar.ForeColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
-        Me.UploadCircleProgressBar.ImageSize = calmeZo.UI.Controls.Modules.ImageSize.None
+        Me.UploadCircleProgressBar.ImageSize = calmeZo.UI.Controls.Modules.ImageSize.Px16
         Me.UploadCircleProgressBar.InnerColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
         Me.UploadCircleProgressBar.InnerMargin = 0
         Me.UploadCircleProgressBar.InnerWidth = 0
@@ -92,7 +92,7 @@ Partial Class ExportResultsControl
         Me.UploadCircleProgressBar.ProgressWidth = 2
         Me.UploadCircleProgressBar.SecondaryFont = New System.Drawing.Font("Segoe UI", 36.0!)
         Me.UploadCircleProgressBar.StartAngle = 270
-        Me.UploadCircleProgressBar.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.None
+        Me.UploadCircleProgressBar.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.InProgress
         Me.UploadCircleProgressBar.Style = System.Windows.Forms.ProgressBarStyle.Marquee
         Me.UploadCircleProgressBar.SubscriptColor = System.Drawing.Color.FromArgb(CType(CType(166, Byte), Integer), CType(CType(166, Byte), Integer), CType(CType(166, Byte), Integer))
         Me.UploadCircleProgressBar.SubscriptMargin = New System.Windows.Forms.Padding(10, -35, 0, 0)

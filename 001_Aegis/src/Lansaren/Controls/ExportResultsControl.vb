@@ -74,7 +74,7 @@ Public Class ExportResultsControl
                                         .DataPropertyName = "Status"
                                         }
         resultNumberColumn.CellStyles.Default.Alignment = Style.Alignment.MiddleCenter
-        resultNumberColumn.EditorType = GetType(GridNumberEditControl)
+        resultNumberColumn.EditorType = GetType(GridNumericUpDownEditControl)
 
         Dim messageResultColumn As New GridColumn(My.Resources.UI_Strings.str_Message1) With {
                                         .AutoSizeMode = ColumnAutoSizeMode.ColumnHeader,
@@ -86,7 +86,7 @@ Public Class ExportResultsControl
                                         .DataPropertyName = "Link"
                                         }
 
-        linkColumn.EditorType = GetType(GridMultilineTextBoxEdit)
+        linkColumn.EditorType = GetType(GridTextBoxXEditControl)
 
         ResultsGrid.PrimaryGrid.Columns.Add(resultNumberColumn)
         ResultsGrid.PrimaryGrid.Columns.Add(messageResultColumn)

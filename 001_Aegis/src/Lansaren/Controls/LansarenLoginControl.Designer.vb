@@ -98,7 +98,7 @@ Partial Class LansarenLoginControl
         Me.CircularProgressBar.BackColor = System.Drawing.Color.Transparent
         resources.ApplyResources(Me.CircularProgressBar, "CircularProgressBar")
         Me.CircularProgressBar.ForeColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
-        Me.CircularProgressBar.ImageSize = calmeZo.UI.Controls.Modules.ImageSize.Small
+        Me.CircularProgressBar.ImageSize = calmeZo.UI.Controls.Modules.ImageSize.Px16
         Me.CircularProgressBar.InnerColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
         Me.CircularProgressBar.InnerMargin = 0
         Me.CircularProgressBar.InnerWidth = 0

@@ -65,12 +65,12 @@ Partial Public Class LansarenLoginControl
 
             Case LoginStatus.Authenticated
 
-                CircularProgressBar.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.Completed
+                CircularProgressBar.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.Success
                 StatusLabel.Text = My.Resources.UI_Strings.str_Authenticated
 
             Case LoginStatus.ErrorAuthenticating
 
-                CircularProgressBar.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.Error
+                CircularProgressBar.Status = calmeZo.UI.Controls.Modules.CircularProgressBarStatus.Fail
                 StatusLabel.Text = My.Resources.UI_Strings.str_Error_Authenticating
                 ErrorLabel.Text = _controller.AuthenticationError
 
@@ -83,7 +83,7 @@ Partial Public Class LansarenLoginControl
         End Select
         ' Stays disabled while authenticating, and whenever either box is empty, e.g. right after
         ' sign-out clears both.
-        SignInOutButton.Enabled = status <> LoginStatus.Authenticating AndAlso Not String.IsNullOrEmpty(UsernameTextbox.Text) AndAlso Not String.IsNullOrEmpty(PasswordTextbox.Text)
+        SignInOutButton.Enabled = status <> LoginStatus.StartAuthentication AndAlso Not String.IsNullOrEmpty(UsernameTextbox.Text) AndAlso Not String.IsNullOrEmpty(PasswordTextbox.Text)
 
 
     End Sub

@@ -658,6 +658,30 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property Aegis_ComboboxAction_PreviewModel() As String
+            Get
+                Return ResourceManager.GetString("Aegis_ComboboxAction_PreviewModel", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Aegis_ComboboxAction_VoxelizeModel() As String
+            Get
+                Return ResourceManager.GetString("Aegis_ComboboxAction_VoxelizeModel", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property ParameterizedString_2() As String
+            Get
+                Return ResourceManager.GetString("ParameterizedString_2", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Error_No_Paths() As String
+            Get
+                Return ResourceManager.GetString("Error_No_Paths", resourceCulture)
+            End Get
+        End Property
+
         ' A number format read under a hidden name: nothing hidden is given back.
 
         Friend ReadOnly Property uu_47() As String
@@ -822,6 +846,92 @@ Namespace My.Resources
         Friend Shared ReadOnly Property str_current_version() As String
             Get
                 Return Resources.ResourceManager.GetString("Strings_str_current_version", Resources.Culture)
+            End Get
+        End Property
+
+    End Class
+
+    ''' <summary>Messages the main window logs while it shows and while it switches to read-only mode (keys MainForm_*).</summary>
+    Friend NotInheritable Class MainForm
+
+        Private Sub New()
+        End Sub
+
+        Friend Shared ReadOnly Property MainShowEventCalledMainFormAlreadyLoadedAndLicenseChecked() As String
+            Get
+                Return Resources.ResourceManager.GetString("MainForm_MainShowEventCalledMainFormAlreadyLoadedAndLicenseChecked", Resources.Culture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property MainShowEventWebServerStatus() As String
+            Get
+                Return Resources.ResourceManager.GetString("MainForm_MainShowEventWebServerStatus", Resources.Culture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property MainShowEventRegistrationStatus() As String
+            Get
+                Return Resources.ResourceManager.GetString("MainForm_MainShowEventRegistrationStatus", Resources.Culture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property ReadOnlyModeRequested() As String
+            Get
+                Return Resources.ResourceManager.GetString("MainForm_ReadOnlyModeRequested", Resources.Culture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property ReadOnlyModeChecksFirstIsAutomaticProjectSaveIsOn() As String
+            Get
+                Return Resources.ResourceManager.GetString("MainForm_ReadOnlyModeChecksFirstIsAutomaticProjectSaveIsOn", Resources.Culture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property ReadOnlyModeCheckIfUserWantsToSaveFirst() As String
+            Get
+                Return Resources.ResourceManager.GetString("MainForm_ReadOnlyModeCheckIfUserWantsToSaveFirst", Resources.Culture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property ReadOnlyModeSaveAtUserRequest() As String
+            Get
+                Return Resources.ResourceManager.GetString("MainForm_ReadOnlyModeSaveAtUserRequest", Resources.Culture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property ReadOnlyModeUserCancelled() As String
+            Get
+                Return Resources.ResourceManager.GetString("MainForm_ReadOnlyModeUserCancelled", Resources.Culture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property ReadOnlyModeUserDeclinedToSave() As String
+            Get
+                Return Resources.ResourceManager.GetString("MainForm_ReadOnlyModeUserDeclinedToSave", Resources.Culture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property ReadOnlyModeCheckIfNeedsToClose() As String
+            Get
+                Return Resources.ResourceManager.GetString("MainForm_ReadOnlyModeCheckIfNeedsToClose", Resources.Culture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property ReadOnlyModeAboutToClose() As String
+            Get
+                Return Resources.ResourceManager.GetString("MainForm_ReadOnlyModeAboutToClose", Resources.Culture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property ReadOnlyModeProceedsWithCheckIn() As String
+            Get
+                Return Resources.ResourceManager.GetString("MainForm_ReadOnlyModeProceedsWithCheckIn", Resources.Culture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property ReadOnlyModeExitOK() As String
+            Get
+                Return Resources.ResourceManager.GetString("MainForm_ReadOnlyModeExitOK", Resources.Culture)
             End Get
         End Property
 

@@ -519,6 +519,42 @@ Namespace My.Resources
             End Get
         End Property
 
+        Public Shared ReadOnly Property RingEntity_DrawOutline_Outline() As String
+            Get
+                Return ResourceManager.GetString("RingEntity_DrawOutline_Outline", resourceCulture)
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property ExpStatusSuffix() As String
+            Get
+                Return ResourceManager.GetString("ExpStatusSuffix", resourceCulture)
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property CombinedExplosiveComboCellEditor_ItemName() As String
+            Get
+                Return ResourceManager.GetString("CombinedExplosiveComboCellEditor_ItemName", resourceCulture)
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property CombinedDetonatorComboCellEditor_ItemName() As String
+            Get
+                Return ResourceManager.GetString("CombinedDetonatorComboCellEditor_ItemName", resourceCulture)
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property ExpStatusNotUsed() As String
+            Get
+                Return ResourceManager.GetString("ExpStatusNotUsed", resourceCulture)
+            End Get
+        End Property
+
+        Public Shared ReadOnly Property msg_unexpected_fss_error() As String
+            Get
+                Return ResourceManager.GetString("msg_unexpected_fss_error", resourceCulture)
+            End Get
+        End Property
+
     End Class
 
 End Namespace

@@ -171,7 +171,7 @@ Partial Class PrimersAndDetonatorsControl
         resources.ApplyResources(Me.fractionalSpacingTextbox, "fractionalSpacingTextbox")
         Me.fractionalSpacingTextbox.BackColor = System.Drawing.Color.Transparent
         Me.fractionalSpacingTextbox.DisplayDigits = 2
-        Me.fractionalSpacingTextbox.DisplayUnit = CalteNor.DelimitedDoubleUnitInput.DisplayUnitMode.base_unit
+        Me.fractionalSpacingTextbox.DisplayUnit = 0
         Me.fractionalSpacingTextbox.MaxBaseValue = Double.PositiveInfinity
         Me.fractionalSpacingTextbox.MinBaseValue = Double.NegativeInfinity
         Me.fractionalSpacingTextbox.Name = "fractionalSpacingTextbox"

@@ -360,12 +360,12 @@ Public Class PrimersAndDetonatorsControl
     Private Sub BindControlsToDataSource()
 
         'Primer
-        primerSpacingTextbox.DataBindings.Add(New Binding(CHECKED_PROPERTY_IDENTIFIER, PrimingParameters, PrimingParameters.PrimerSpacingIdentifier, True, DataSourceUpdateMode.OnPropertyChanged))
-        distanceToEndOfChargeTextbox.DataBindings.Add(New Binding(CHECKED_PROPERTY_IDENTIFIER, PrimingParameters, PrimingParameters.DistanceToEndOfChargeIdentifier, True, DataSourceUpdateMode.OnPropertyChanged))
-        offsetFromBreakthroughTextbox.DataBindings.Add(New Binding(CHECKED_PROPERTY_IDENTIFIER, PrimingParameters, PrimingParameters.OffsetFromBreakthroughIdentifier, True, DataSourceUpdateMode.OnPropertyChanged))
+        primerSpacingTextbox.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, PrimingParameters, PrimingParameters.PrimerSpacingIdentifier, True, DataSourceUpdateMode.OnPropertyChanged))
+        distanceToEndOfChargeTextbox.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, PrimingParameters, PrimingParameters.DistanceToEndOfChargeIdentifier, True, DataSourceUpdateMode.OnPropertyChanged))
+        offsetFromBreakthroughTextbox.DataBindings.Add(New Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, PrimingParameters, PrimingParameters.OffsetFromBreakthroughIdentifier, True, DataSourceUpdateMode.OnPropertyChanged))
 
         'Fractional spacing
-        fractionalSpacingTextbox.DataBindings.Add(New Binding(VALUE_PROPERTY_IDENTIFIER, Me, FRACTIONAL_DISTANCES_PROPERTY_IDENTIFIER, True, DataSourceUpdateMode.OnPropertyChanged))
+        fractionalSpacingTextbox.DataBindings.Add(New Binding(CalteNor.DelimitedDoubleUnitInput.PI_BASE_VALUES, Me, FRACTIONAL_DISTANCES_PROPERTY_IDENTIFIER, True, DataSourceUpdateMode.OnPropertyChanged))
         ' These bindings write back through the PropertyChanged events raised by this control's
         ' setters.
         Me.DataBindings.Add(New Binding(PRIMER_PROPERTY_IDENTIFIER, PrimingParameters, PRIMER_PROPERTY_IDENTIFIER, True, DataSourceUpdateMode.OnPropertyChanged))

@@ -1,0 +1,68 @@
+Imports UUBase.Common.Core
+Imports UUBase.Common.Math.Geometry
+Imports AegisProject = Global.Aegis.Project
+
+Namespace Aegis.Project
+
+    ''' <summary>
+    ''' Managing blasts as the blast management window does: the selected holes' charges go to a new
+    ''' blast through the interaction object, the assignment is undone and redone, and closing
+    ''' without OK reverts every edit.
+    ''' </summary>
+    Public Class BlastManagementTests
+
+        Private Shared Function NewProjectWithChargedRing(ByRef ring As Ring) As AegisProject
+            Dim project As New AegisProject()
+            Dim ringSet As New Global.Aegis.RingSet("Stope 1", Global.Aegis.RingSet.SourceType.Generated)
+            project.ActiveScenario.RingSets.Add(ringSet)
+            project.ActiveScenario.ActiveRingSet = ringSet
+            ring = New Ring("R1") With {.plane = New Plane3(New Point3(0, 0, 0), New Vector3(0, 1, 0))}
+            For i As Integer = 0 To 1
+                Dim hole As New Hole("H" & (i + 1), New Polyline({New Point3(i * 2.0, 0, 0), New Point3(i * 2.0, 0, 10)}), 0.045)
+                hole.Charges.Add(New Charge(hole.Polyline.CloneSection(2.0, 9.0), New Explosive("ANFO", "ANFO", 850, 3.7, Nothing), 0.04))
+                ring.Holes.Add(hole)
+            Next
+            Dim add As New Global.Aegis.AddRingsToRingsetCommand({New Global.Aegis.RingEntity(ringSet, ring)}, ringSet)
+            add.Execute()
+            Return project
+        End Function
+
+        <Fact>
+        Public Sub SelectedChargesGoToANewBlastAndTheAssignmentIsUndoneAndRedone()
+            Dim ring As Ring = Nothing
+            Dim project = NewProjectWithChargedRing(ring)
+            Dim io As New Global.Aegis.BlastManagementFormInteractionObject(project)
+            io.SelectedHoles.Add(ring.Holes(0))
+
+            io.AssignSelectedChargesToNewBlast()
+            Assert.Single(project.ActiveScenario.Blasts)
+            Assert.Equal(project.ActiveScenario.Blasts(0).Index, ring.Holes(0).Charges(0).BlastId)
+            Assert.Equal(-1, ring.Holes(1).Charges(0).BlastId)
+
+            io.Undo()
+            Assert.Empty(project.ActiveScenario.Blasts)
+            Assert.Equal(-1, ring.Holes(0).Charges(0).BlastId)
+            io.Redo()
+            Assert.Single(project.ActiveScenario.Blasts)
+        End Sub
+
+        <Fact>
+        Public Sub ClosingWithoutOkRevertsEveryEdit()
+            Dim ring As Ring = Nothing
+            Dim project = NewProjectWithChargedRing(ring)
+            Dim model As New Global.Aegis.BlastManagementFormViewModel(Nothing, project)
+            model.InteractionObject.SelectAllInActiveRingSet()
+            model.InteractionObject.AssignSelectedChargesToNewBlast()
+            model.InteractionObject.AddNewBlast()
+            Assert.Equal(2, project.ActiveScenario.Blasts.Count)
+            Assert.True(model.UndoableActionsAvailable)
+
+            model.RevertChanges()
+            Assert.Empty(project.ActiveScenario.Blasts)
+            Assert.All(ring.Holes, Sub(h) Assert.Equal(-1, h.Charges(0).BlastId))
+            Assert.False(model.UndoableActionsAvailable)
+        End Sub
+
+    End Class
+
+End Namespace
