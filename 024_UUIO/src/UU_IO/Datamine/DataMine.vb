@@ -12,7 +12,7 @@ Namespace UU_IO.Datamine
 ''' </summary>
 <LicenseProvider(GetType(ComponentLicenseProvider))>
 Public Class DatamineHole
-    Public Property Points As List(Of HolePoint)
+    Public Property Points As New List(Of HolePoint)
     Public Property Name As String
     Public Property Pivot As HolePoint
     Public Property Comments As String
@@ -71,7 +71,7 @@ Public Class DatamineRing
     ''' <summary>
     ''' Holes are keyed by an integer, and Add throws if a hole already exists under that key.
     ''' </summary>
-    Public Property Holes As Dictionary(Of Integer, DatamineHole)
+    Public Property Holes As New Dictionary(Of Integer, DatamineHole)
     ''' <summary>
     ''' Origin data for the ring. Pivot point of the ring.
     ''' </summary>
