@@ -11,6 +11,13 @@ using DevComponents.DotNetBar.Charts.Style;
 
 namespace DevComponents.DotNetBar.Charts
 {
+    /// <summary>The print helper of a chart (prints the chart on a page); the program only makes one.</summary>
+    public class ChartPrint
+    {
+        private readonly ChartControl chartControl;
+        public ChartPrint(ChartControl chartControl) { this.chartControl = chartControl; }
+    }
+
     [ToolboxItem(true)]
     public class ChartControl : Control, INotifyPropertyChanged
     {
