@@ -84,8 +84,15 @@ Public Class LengthControlWithUnit
                 Me.Value = If(DisplayBaseUnits, _baseValue, displayValue)
             End If
             OnPropertyChanged(PI_BASE_VALUE)
+            RaiseEvent BaseValueChanged(Me, EventArgs.Empty)
         End Set
     End Property
+
+    ''' <summary>
+    ''' Raised with PropertyChanged: a binding that listens for a property's own change event
+    ''' (Mono's) writes the value back through it.
+    ''' </summary>
+    Public Event BaseValueChanged As EventHandler
 
     Public Const PI_DISPLAYED_DIGITS As String = "DisplayedDigits"
     Private _displayedDigits As Integer
