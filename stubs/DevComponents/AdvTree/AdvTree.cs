@@ -326,6 +326,19 @@ namespace DevComponents.AdvTree
             set => SelectedNode = value >= 0 && value < TopNodes.Count ? TopNodes[value] : null;
         }
 
+        /// <summary>Takes one node out of the selection, leaving the others selected.</summary>
+        public void DeselectNode(Node node, eTreeAction action)
+        {
+            if (node == null || !SelectedNodes.Contains(node)) return;
+            _selectionEvents++;
+            try
+            {
+                SelectedNodes.Remove(node);
+                OnAfterNodeDeselect(new AdvTreeNodeEventArgs(action, node));
+            }
+            finally { EndSelectionEvents(); }
+        }
+
         /// <summary>Selects a node alone (Nothing clears the selection); BeforeNodeSelect handlers may cancel.</summary>
         public void SelectNode(Node node, eTreeAction action)
         {
