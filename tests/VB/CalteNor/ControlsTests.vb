@@ -91,15 +91,16 @@ Namespace CalteNor
             Dim column As New GridColumnDoubleWithUnits("Length") With {
                 .UnitConverter = New LengthConverter(LengthConverter.IDX_m, LengthConverter.IDX_m),
                 .DefaultMetricUnit = LengthConverter.IDX_m, .DefaultImperialUnit = LengthConverter.IDX_ft}
-            Dim grid As New AwesomeSupergrid()
-            grid.PrimaryGrid.Columns.Add(column)
-            grid.Units = AwesomeGridEnumerations.GridUnits.ColumnSpecific
-            column.ColumnSpecificUnit = LengthConverter.IDX_mm
-            Assert.Equal(LengthConverter.IDX_mm, column.DisplayUnit)
-            grid.Units = AwesomeGridEnumerations.GridUnits.Metric
-            Assert.Equal(LengthConverter.IDX_m, column.DisplayUnit)
-            grid.Units = AwesomeGridEnumerations.GridUnits.ColumnSpecific
-            Assert.Equal(LengthConverter.IDX_mm, column.DisplayUnit)
+            Using grid As New AwesomeSupergrid()
+                grid.PrimaryGrid.Columns.Add(column)
+                grid.Units = AwesomeGridEnumerations.GridUnits.ColumnSpecific
+                column.ColumnSpecificUnit = LengthConverter.IDX_mm
+                Assert.Equal(LengthConverter.IDX_mm, column.DisplayUnit)
+                grid.Units = AwesomeGridEnumerations.GridUnits.Metric
+                Assert.Equal(LengthConverter.IDX_m, column.DisplayUnit)
+                grid.Units = AwesomeGridEnumerations.GridUnits.ColumnSpecific
+                Assert.Equal(LengthConverter.IDX_mm, column.DisplayUnit)
+            End Using
         End Sub
 
         <Fact>
