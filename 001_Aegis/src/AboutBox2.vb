@@ -4,6 +4,11 @@ Public Class AboutBox2
 
 #Region "Constructors/Destructors"
 
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+    End Sub
+
     Private Sub OKButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles OKButton.Click
         Me.Close()
     End Sub

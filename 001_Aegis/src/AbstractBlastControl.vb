@@ -10,7 +10,7 @@ Public MustInherit Class AbstractBlastControl
 #End Region
 
 #Region " Private "
-    Protected _2dRings As List(Of RingRenderer2D)
+    Protected _2dRings As New List(Of RingRenderer2D)
     Protected _hoverRing As RingRenderer2D
     Protected _ringColumn As BlastRingColumnHeader
     Protected _holeColumn As DevComponents.AdvTree.ColumnHeader
@@ -524,12 +524,27 @@ Public MustInherit Class AbstractBlastControl
     Public Class BlastRingSetRow
         Inherits BlastBaseNode
 
+        ''' <summary>A ring set's row: its name and icon, with a check box where rings are picked for the blast.</summary>
+        Public Sub New(text As String, image As System.Drawing.Image, checkBoxVisible As Boolean)
+            Me.Text = text
+            Me.Image = image
+            Me.CheckBoxVisible = checkBoxVisible
+        End Sub
     End Class
 
     Public Class BlastRingRow
         Inherits BlastBaseNode
         'A ring renderer for painting the screen so the selected ring and set will come to the fore
         Private _r2D As RingRenderer2D
+
+        ''' <summary>A ring's row: its name and icon; the renderer paints the ring beside the row's children.</summary>
+        Public Sub New(text As String, image As System.Drawing.Image, ringRenderer As RingRenderer2D, checkBoxVisible As Boolean)
+            Me.Text = text
+            Me.Image = image
+            _r2D = ringRenderer
+            Me.CheckBoxVisible = checkBoxVisible
+        End Sub
+
         Public ReadOnly Property RingRenderer() As RingRenderer2D
             Get
                 Return _r2D
@@ -549,6 +564,13 @@ Public MustInherit Class AbstractBlastControl
 
     Public Class BlastSpacerRow
         Inherits Node
+
+        ''' <summary>An empty row padding a ring's rows, with an empty cell under each of the control's columns.</summary>
+        Public Sub New(control As AbstractBlastControl)
+            For i As Integer = 1 To control.Columns.Count - 1
+                Cells.Add(New Cell())
+            Next
+        End Sub
     End Class
 
     Public Class BlastRingColumnHeader

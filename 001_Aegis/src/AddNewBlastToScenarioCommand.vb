@@ -14,6 +14,11 @@ Public Class AddNewBlastToScenarioCommand
 
     End Sub
 
+    ''' <summary>A new blast, named and coloured as the scenario's next one, added to the scenario.</summary>
+    Public Sub New(scenario As Scenario)
+        myScenario = scenario
+    End Sub
+
     Public Overrides ReadOnly Property CommandName As String
         Get
             Return "Add new Blast"

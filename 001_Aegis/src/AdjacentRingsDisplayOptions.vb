@@ -10,6 +10,31 @@ Public Class AdjacentRingsDisplayOptions
 
     Dim m_orig As AdjacentRingsDisplaySettings
 
+    ''' <summary>The theme's adjacent-ring look: each change goes to the theme at once; Cancel loads the snapshot m_orig back.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        Dim settings = _global.Theme.AdjacentRingSettings
+        m_orig = settings.Clone()
+        HoleScale = settings.AdjacentRingsHoleStyle.Thickness
+        HoleColor = settings.AdjacentRingsHoleStyle.Color
+        HoleLineStyle = settings.AdjacentRingsHoleStyle.DashStyle
+        RingTolerance = settings.AdjacentRingTolerance
+        AddHandler HoleColorDropdown.SelectedColorChanged, AddressOf HoleColorDropdown_ColorSelected
+        AddHandler HoleLineStyleDropdown.DashStyleSelected, Sub(ds) HoleLineStyleDropdown_DashStyleSelected()
+        AddHandler PropertyChanged, AddressOf ApplyToTheme
+    End Sub
+
+    Private Sub ApplyToTheme(sender As Object, e As PropertyChangedEventArgs)
+        Dim settings = _global.Theme.AdjacentRingSettings
+        Select Case e.PropertyName
+            Case PI_HOLE_SCALE : settings.AdjacentRingsHoleStyle.Thickness = m_holeScale
+            Case PI_HOLE_COLOR : settings.AdjacentRingsHoleStyle.Color = m_holeColor
+            Case PI_HOLE_LINE_STYLE : settings.AdjacentRingsHoleStyle.DashStyle = m_holeLineStyle
+            Case PI_RING_TOLERANCE : settings.AdjacentRingTolerance = m_ringTolerance
+        End Select
+    End Sub
+
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
     Protected Sub OnPropertyChanged(propertyName As String)

@@ -49,6 +49,24 @@ Public Class AdvancedIsosurfaceForm
     Private m_meshList As List(Of AegisMesh)
     Private m_color As Color
 
+    ''' <summary>
+    ''' The isosurface of the blast's charges, per explosive distance, shown in the viewport; the
+    ''' blast's break mesh as it is now comes back unless OK is clicked. The last resolution,
+    ''' colour and distance are remembered in the settings' string map.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, blast As Blast, viewport As CADViewportControl)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        m_blast = blast
+        m_breakMesh = blast.BreakMesh
+        ViewportControl = viewport
+        BlastKey = "AdvancedIsosurfaceForm - Distance"
+        resolutionKey = "AdvancedIsosurfaceForm - Resolution"
+        colorKeyR = "AdvancedIsosurfaceForm - Color R"
+        colorKeyG = "AdvancedIsosurfaceForm - Color G"
+        colorKeyB = "AdvancedIsosurfaceForm - Color B"
+    End Sub
+
     Private Sub LoadSettings()
         Me.resolutionUnitNumericDisplayTextbox.Units = New UUBase.Common.Math.Units.LengthConverter(UUBase.Common.Math.Units.Length.Unit.FEET, UUBase.Common.Math.Units.Length.Unit.INCH)
         Me.resolutionUnitNumericDisplayTextbox.RoundingProvider = New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.ToNearestHundredth, 0.01)
@@ -98,7 +116,9 @@ Public Class AdvancedIsosurfaceForm
     End Property
 
     Private Sub AdvancedIsosurfaceForm_Load(sender As Object, e As EventArgs) Handles Me.Load
-        BlastFormHelpers.Initialize(Me, m_blast)
+        ' The stored resolution and colour, then one isodistance row per explosive of the blast.
+        LoadSettings()
+        Inflate()
         ' An empty blast returns before the flag is set, so this form never generates a surface.
         If m_blast.IsEmpty() Then Return
         m_generationComplete = True

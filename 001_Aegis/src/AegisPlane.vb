@@ -43,6 +43,39 @@ Partial Public Class AegisPlane
     ''' source's values even if that load raises Color or other notifications handled by
     ''' OnPlanePropertyChanged.
     ''' </summary>
+    ''' <summary>
+    ''' A new plane, shown, whose viewing rectangle has the two points as opposite corners (sides
+    ''' along the plane's own axes), as the plane tools draw it.
+    ''' </summary>
+    Public Sub New(ByVal plane As UUBase.Common.Math.Geometry.Plane3, ByVal color As Color, ByVal id As String,
+                   ByVal corner1 As UUBase.Common.Math.Geometry.Point3, ByVal corner2 As UUBase.Common.Math.Geometry.Point3)
+        MyBase.New(plane, color, True, RectangleSide(plane, corner1, corner2, True), RectangleSide(plane, corner1, corner2, False),
+                   UUBase.Common.Math.Geometry.Point3.midpoint(corner1, corner2), 0)
+        _id = id
+        _meta_data = New MetaData()
+    End Sub
+
+    ''' <summary>A new plane, shown, through the four corners of its viewing rectangle (the section view's quad).</summary>
+    Public Sub New(ByVal color As Color, ByVal id As String, ByVal p1 As UUBase.Common.Math.Geometry.Point3, ByVal p2 As UUBase.Common.Math.Geometry.Point3,
+                   ByVal p3 As UUBase.Common.Math.Geometry.Point3, ByVal p4 As UUBase.Common.Math.Geometry.Point3)
+        Me.New(New UUBase.Common.Math.Geometry.Plane3(p1, p2, p4), color, id, p1, p3)
+        CreateViewingQuadFromPoints(p1, p2, p3, p4)
+    End Sub
+
+    ''' <summary>A copy of the plane whose viewing rectangle has the two points as opposite corners.</summary>
+    Public Sub New(ByVal aegis_plane As AegisPlane, ByVal corner1 As UUBase.Common.Math.Geometry.Point3, ByVal corner2 As UUBase.Common.Math.Geometry.Point3)
+        Me.New(aegis_plane)
+        CreateViewingQuadFromPoints(corner1, corner2)
+    End Sub
+
+    ''' <summary>The width (along the plane's u axis) or the height (along v) of the rectangle with these opposite corners.</summary>
+    Private Shared Function RectangleSide(plane As UUBase.Common.Math.Geometry.Plane3, corner1 As UUBase.Common.Math.Geometry.Point3,
+                                          corner2 As UUBase.Common.Math.Geometry.Point3, alongU As Boolean) As Double
+        Dim frame As New UUBase.Common.Math.Geometry.CoordinatePlane3(plane)
+        Dim a = frame.World3d_To_Local2d(corner1), b = frame.World3d_To_Local2d(corner2)
+        Return If(alongU, System.Math.Abs(b.X - a.X), System.Math.Abs(b.Y - a.Y))
+    End Function
+
     ''' <summary>A copy of the plane: its geometry and style, id, group, tags, comments and metadata.</summary>
     Public Sub New(ByVal aegis_plane As AegisPlane)
         MyBase.New()

@@ -8,6 +8,13 @@ Public Class AnnotatedPointEditorPanelViewModel
 
     Public ReadOnly Property PointStyle As UUBase.Common.ObjectStyles.PointStyle
 
+    ''' <summary>The editor of the style: its colour, and the icons the SVG folder holds to pick the stamp from.</summary>
+    Public Sub New(style As UUBase.Common.ObjectStyles.PointStyle)
+        PointStyle = style
+        If style IsNot Nothing Then Color = style.Color
+        SetupIcons()
+    End Sub
+
     ''' <summary>
     ''' Both lists hold the same image object per file, at 16×16 and 48×48, so an index refers to
     ''' the same icon in each.

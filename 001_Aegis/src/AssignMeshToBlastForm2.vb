@@ -27,6 +27,26 @@ Partial Public Class AssignMeshToBlastForm2
     Private _progressText As String
     Private _progressPercent As Integer
 
+    ''' <summary>
+    ''' The volumes the blast breaks of the mesh given (ore and host rock), computed on a voxel grid
+    ''' and shown in the viewport; the blast's break mesh and volumes as they are now come back
+    ''' unless OK is clicked.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, blast As Blast, mesh As AegisMesh)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _blast = blast
+        _mesh = mesh
+        _originalBreakMesh = blast.BreakMesh
+        _originalOreVolume = blast.OreVolumeBroken
+        _originalHostRockVolume = blast.HostRockVolumeBroken
+        _originalPotentialVolumeErrors = blast.PotentialVolumeErrors
+        _resolutionSettingKey = "AssignMeshToBlastForm2 - Resolution"
+        AddHandler Load, AddressOf AssignMeshToBlastForm2_Load
+        AddHandler FormClosing, AddressOf AssignMeshToBlastForm2_FormClosing
+        AddHandler HelpButtonClicked, AddressOf AssignMeshToBlastForm2_HelpButtonClicked
+    End Sub
+
 #Region "Properties"
     Public Property Resolution As Double
         Get
@@ -231,7 +251,9 @@ Partial Public Class AssignMeshToBlastForm2
 #Region "Events"
 
     Private Sub AssignMeshToBlastForm2_Load(ByVal sender As Object, ByVal e As System.EventArgs)
-        setBreakResolutions(Me, Me._blast)
+        ' The resolution last accepted with OK (1 at first; a stored zero would fall below the input's minimum).
+        Dim storedResolution = calmeZo.Utilities.Helpers.DictionaryHelpers.RetrieveValueFromDictionary(_global.StringMap, Me._resolutionSettingKey, 1.0)
+        Me.Resolution = If(storedResolution = 0, 1.0, storedResolution)
 
         ' An empty blast leaves _loaded False, so no computation ever starts for it.
         If Me._blast.IsEmpty() Then Return

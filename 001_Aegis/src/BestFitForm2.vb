@@ -33,6 +33,25 @@ Public Class BestFitForm2
     Private _synchronizationContext As System.Threading.SynchronizationContext
     Private _volumeCalculationModule As VolumeCalculationModule
     Private issueMeshes As List(Of AegisMesh)
+
+    ''' <summary>Best fit of a break mesh for the blast; the blast's break and volumes as they were are kept for a cancel.</summary>
+    Public Sub New(globalSettings As GlobalSettings, blast As Blast, viewport As UU_CAD.CADViewportControl, stateManager As StateManager)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        theBlast = blast
+        cadControl = viewport
+        _stateManager = stateManager
+        _synchronizationContext = System.Threading.SynchronizationContext.Current
+        disposeBreakMesh = blast.BreakMesh
+        preBreakOreVolume = blast.OreVolumeBroken
+        preBreakHostRockVolume = blast.HostRockVolumeBroken
+        preVolumeErrors = blast.PotentialVolumeErrors
+        PopulateDrawingMeshesControl()
+        PopulateBreakMeshControl()
+        AddHandler Shown, AddressOf BestFitForm2_Shown
+        AddHandler FormClosing, AddressOf BestFitForm2_FormClosing
+        AddHandler HelpButtonClicked, AddressOf BestFitForm2_HelpButtonClicked
+    End Sub
     Private Const SECONDS_TO_TIMEOUT As Integer = 4
 
     Private Sub okButton_Click(sender As Object, e As EventArgs) Handles okButton.Click

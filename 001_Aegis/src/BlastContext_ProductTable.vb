@@ -30,7 +30,7 @@ Partial Public Class BlastContext_ProductTable
     Public Const PI_PRODUCT_TYPE = "Product"
     Dim _displayedUnit As CostModelTableItemHelper.DisplayedUnitType
     Public Const PI_DISPLAYED_UNIT = "DisplayedUnits"
-    Dim _CURRENT_VERSION As Integer
+    Dim _CURRENT_VERSION As Integer = 2
 
     Protected Overrides Function GetHeader() As String()
         Dim result() As String

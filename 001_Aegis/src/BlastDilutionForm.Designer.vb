@@ -276,9 +276,9 @@ Partial Class BlastDilutionForm
         Me.ProjectTreeControl1.BlockModelNode.Font = Nothing
         Me.ProjectTreeControl1.BlockModelNode.Height = 20
         Me.ProjectTreeControl1.BlockModelNode.Icon = Nothing
-        Me.ProjectTreeControl1.ComparisonMeshNode.Font = Nothing
-        Me.ProjectTreeControl1.ComparisonMeshNode.Height = 20
-        Me.ProjectTreeControl1.ComparisonMeshNode.Icon = Nothing
+        Me.ProjectTreeControl1.ComparisonNode.Font = Nothing
+        Me.ProjectTreeControl1.ComparisonNode.Height = 20
+        Me.ProjectTreeControl1.ComparisonNode.Icon = Nothing
         Me.ProjectTreeControl1.ComparisonNode.Font = Nothing
         Me.ProjectTreeControl1.ComparisonNode.Height = 20
         Me.ProjectTreeControl1.ComparisonNode.Icon = Nothing

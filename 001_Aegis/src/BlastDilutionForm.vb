@@ -81,7 +81,7 @@ Public Class BlastDilutionForm
         UnitNumericDisplayTextboxResolution.Value = ComputeResolutionValue
         UnitNumericDisplayTextboxResolution.DataBindings.Add("Value", Me, COMPUTE_RESOLUTION_PROPERTY_IDENTIFIER, True, DataSourceUpdateMode.OnValidation)
 
-        Dim root As New ProjectTree.NodeClass.ProjectTreeRoot()
+        Dim root As New ProjectTree.NodeClass.ProjectTreeRoot(blast.Id)
         ProjectTreeControl1.ProjectTree = root
         BackgroundTreeNode = New BlastCavityTreeNode(blast, globalSettings) With {.Expanded = True}
         root.add(BackgroundTreeNode)
@@ -674,7 +674,7 @@ Public Class BlastDilutionForm
 
     End Sub
 
-    Private Sub ButtonPrint_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ButtonPrint_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonPrint.Click
 
         PrintForm()
 

@@ -81,10 +81,10 @@ Public Class BlastManagementPlanViewSettingsSection
         ' property twice throws in Windows Forms, and clearing also drops any binding to a
         ' previous settings object.
         panel_grid_information.DataBindings.Clear()
-        If _settings IsNot Nothing Then panel_grid_information.DataBindings.Add(New UUBase.Common.Databinding.NegateBinding(NameOf(panel_grid_information.Visible), _settings, NameOf(_settings.DrawDatabaseObjects)))
+        If _settings IsNot Nothing Then panel_grid_information.DataBindings.Add(New UUBase.Common.Databinding.NegateBinding(NameOf(panel_grid_information.Visible), _settings, BlastManagementPlanViewSettings.PI_IS_REALISTIC))
 
         panel_viewport_info.DataBindings.Clear()
-        If _settings IsNot Nothing Then panel_viewport_info.DataBindings.Add(New UUBase.Common.Databinding.NegateBinding(NameOf(panel_viewport_info.Visible), _settings, NameOf(_settings.DrawDatabaseObjects)))
+        If _settings IsNot Nothing Then panel_viewport_info.DataBindings.Add(New UUBase.Common.Databinding.NegateBinding(NameOf(panel_viewport_info.Visible), _settings, BlastManagementPlanViewSettings.PI_IS_REALISTIC))
 
         dui_ring_marker_fixed_width.DataBindings.Clear()
         ' OnPropertyChanged pushes every edit to the settings at once, rather than waiting until
@@ -108,26 +108,27 @@ Public Class BlastManagementPlanViewSettingsSection
 
         chk_grid_show.DataBindings.Clear()
         ' chk_grid_show and chk_grid_visible are both bound to the grid settings' ShowGridLines, so the overlays tab and
-        ' the grid tab show the same state. Enabled follows DrawDatabaseObjects, which means the
-        ' grid, compass and scale checkboxes are greyed out while that flag is False.
+        ' the grid tab show the same state. Enabled follows isRealisticMode (holes in their true
+        ' positions, the only mode that draws the grid, compass and scale), which means these
+        ' checkboxes are greyed out in the relative modes.
         If _settings IsNot Nothing Then chk_grid_show.DataBindings.Add(NameOf(chk_grid_show.Checked), _settings.GridDisplaySettings, NameOf(_settings.GridDisplaySettings.ShowGridLines), True, DataSourceUpdateMode.OnPropertyChanged)
-        If _settings IsNot Nothing Then chk_grid_show.DataBindings.Add(NameOf(chk_grid_show.Enabled), _settings, NameOf(_settings.DrawDatabaseObjects), True, DataSourceUpdateMode.OnPropertyChanged)
+        If _settings IsNot Nothing Then chk_grid_show.DataBindings.Add(NameOf(chk_grid_show.Enabled), _settings, BlastManagementPlanViewSettings.PI_IS_REALISTIC, True, DataSourceUpdateMode.OnPropertyChanged)
 
         chk_grid_visible.DataBindings.Clear()
         If _settings IsNot Nothing Then
             chk_grid_visible.DataBindings.Add(NameOf(chk_grid_visible.Checked), _settings.GridDisplaySettings, NameOf(_settings.GridDisplaySettings.ShowGridLines), True, DataSourceUpdateMode.OnPropertyChanged)
         End If
         If _settings IsNot Nothing Then
-            chk_grid_visible.DataBindings.Add(NameOf(chk_grid_visible.Enabled), _settings, NameOf(_settings.DrawDatabaseObjects), True, DataSourceUpdateMode.OnPropertyChanged)
+            chk_grid_visible.DataBindings.Add(NameOf(chk_grid_visible.Enabled), _settings, BlastManagementPlanViewSettings.PI_IS_REALISTIC, True, DataSourceUpdateMode.OnPropertyChanged)
         End If
 
         chk_compass.DataBindings.Clear()
         If _settings IsNot Nothing Then chk_compass.DataBindings.Add(NameOf(chk_compass.Checked), _settings.CompassSettings, NameOf(_settings.CompassSettings.Show), True, DataSourceUpdateMode.OnPropertyChanged)
-        If _settings IsNot Nothing Then chk_compass.DataBindings.Add(NameOf(chk_compass.Enabled), _settings, NameOf(_settings.DrawDatabaseObjects), True, DataSourceUpdateMode.OnPropertyChanged)
+        If _settings IsNot Nothing Then chk_compass.DataBindings.Add(NameOf(chk_compass.Enabled), _settings, BlastManagementPlanViewSettings.PI_IS_REALISTIC, True, DataSourceUpdateMode.OnPropertyChanged)
 
         chk_scale.DataBindings.Clear()
         If _settings IsNot Nothing Then chk_scale.DataBindings.Add(NameOf(chk_scale.Checked), _settings, "", True, DataSourceUpdateMode.OnPropertyChanged)
-        If _settings IsNot Nothing Then chk_scale.DataBindings.Add(NameOf(chk_scale.Enabled), _settings, NameOf(_settings.DrawDatabaseObjects), True, DataSourceUpdateMode.OnPropertyChanged)
+        If _settings IsNot Nothing Then chk_scale.DataBindings.Add(NameOf(chk_scale.Enabled), _settings, BlastManagementPlanViewSettings.PI_IS_REALISTIC, True, DataSourceUpdateMode.OnPropertyChanged)
 
         ls_selected_ring.DataBindings.Clear()
         If _settings IsNot Nothing Then ls_selected_ring.DataBindings.Add("", _settings.RingMarkerDisplaySettings, "", True, DataSourceUpdateMode.OnPropertyChanged)

@@ -3,6 +3,15 @@ Public Class BlastPlanViewItemDisplaySettingsForm
 
     Private _settings As BlastPlanViewItemDisplaySettings
 
+    ''' <summary>The options of a report's blast plan view: its overlays and grid pages.</summary>
+    Public Sub New(global_settings As GlobalSettings, settings As BlastPlanViewItemDisplaySettings)
+        MyBase.New(global_settings)
+        InitializeComponent()
+        _settings = settings
+        _subSections.Add(New BlastPlanViewItemDisplaySettingsSection(global_settings, settings))
+        AddControls()
+    End Sub
+
     Private Sub btn_save_to_defaults_Click(sender As Object, e As EventArgs) Handles btn_save_to_defaults.Click
 
         If _global IsNot Nothing Then

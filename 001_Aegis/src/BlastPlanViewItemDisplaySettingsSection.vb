@@ -5,6 +5,15 @@ Public Class BlastPlanViewItemDisplaySettingsSection
     Private GridSettingsSection As AxisDisplaySettingsSection
     Private _global As BlastPlanViewItemDisplaySettings
 
+    ''' <summary>The blast plan view's overlays page, with the page of its grid under it.</summary>
+    Public Sub New(global_settings As GlobalSettings, settings As BlastPlanViewItemDisplaySettings)
+        MyBase.New(global_settings, settings)
+        InitializeComponent()
+        Me._global = settings
+        GridSettingsSection = New AxisDisplaySettingsSection(global_settings, settings.GridSettings)
+        AddSubSection(node_parent, GridSettingsSection)
+        BindAllControls()
+    End Sub
 
     Public ReadOnly Property GridSettingsNode As DevComponents.AdvTree.Node
         Get

@@ -27,6 +27,12 @@ Partial Public Class BlastSequenceControl
 
 #End Region
 
+    ''' <summary>BlastSequenceRenderer draws the rows (hot cell, stripes); a typed sequence goes through edit_AfterCellEdit.</summary>
+    Public Sub New()
+        SetSystemRenderer(New BlastSequenceRenderer())
+        AddHandler AfterCellEdit, AddressOf edit_AfterCellEdit
+    End Sub
+
 #Region " Public Properties "
 
     <ComponentModel.Browsable(False)>

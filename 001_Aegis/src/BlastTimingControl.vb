@@ -21,6 +21,22 @@ Partial Public Class BlastTimingControl
 
 	Public Property Blast As Blast
 
+	''' <summary>
+	''' Columns: the ring drawing, the row label (CellColumn) and the timing bars (TimingCostColumn), whose
+	''' cells BlastTimingRenderer draws; the time scale follows expanding and collapsing, and an edited bar
+	''' takes the typed time.
+	''' </summary>
+	Public Sub New()
+		_ringColumn = New BlastRingColumnHeader()
+		CellColumn = New ColumnHeader()
+		TimingCostColumn = New ColumnHeader(My.Resources.UI_Strings.str_Timing)
+		Columns.AddRange({_ringColumn, CellColumn, TimingCostColumn})
+		SetSystemRenderer(New BlastTimingRenderer())
+		AddHandler AfterExpand, AddressOf TimingTree_NodeExpanding
+		AddHandler AfterCollapse, AddressOf TimingTree_NodeCollapsing
+		AddHandler AfterCellEdit, AddressOf CellColumn_CellEndEdit
+	End Sub
+
 	<Browsable(False)>
 	Public Property BlastId As Integer
 		Get

@@ -88,10 +88,10 @@ Partial Public Class BlastTimingItem
         Me.New(0)
     End Sub
 
-    ''' <summary>The item for a ring set (1), a blast (2) or no context (any other value).</summary>
+    ''' <summary>The item for a ring set (1), a blast (2) or a ring (any other value), as BlastTimingItemDP.LoadFromDataPackage numbers them.</summary>
     Public Sub New(item As Integer)
         MyBase.New()
-        _context = If(item = 1, IReportItem.ItemContext.RingSet, If(item = 2, IReportItem.ItemContext.Blast, IReportItem.ItemContext.None))
+        _context = If(item = 1, IReportItem.ItemContext.RingSet, If(item = 2, IReportItem.ItemContext.Blast, IReportItem.ItemContext.Ring))
         _rings = New List(Of HoleTiming())()
         _ringNameHeaders = New List(Of String)()
         _ringEntities = New List(Of RingEntity)()

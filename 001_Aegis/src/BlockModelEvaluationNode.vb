@@ -11,6 +11,14 @@ Public Class BlockModelEvaluationNode
     Private m_scenario As Scenario
     Private m_bme_rings As BlockModelEvaluation.BlockModelEvaluationRings
 
+    ''' <summary>The tree node of a scenario's block model evaluation, with a child per ring result.</summary>
+    Public Sub New(bmeRings As BlockModelEvaluation.BlockModelEvaluationRings, scenario As Scenario)
+        MyBase.New()
+        m_bme_rings = bmeRings
+        m_scenario = scenario
+        populateChildren()
+    End Sub
+
     Public Overrides ReadOnly Property ReferenceObject As Object
         Get
             Return m_bme_rings

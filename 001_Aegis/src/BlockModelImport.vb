@@ -5,6 +5,13 @@ Public Class BlockModelImport
     Private _datamineFileName As String
     Private Const BLOCK_MODEL_FILE_KEY = "AegisImportBlockModelDefaultFile"
 
+    ''' <summary>Imports a Datamine block model into the active project.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        AddHandler Load, AddressOf BlockModelImport_Load
+    End Sub
+
     Private Sub BlockModelImport_Load(sender As Object, e As EventArgs)
 
         If StringMap.ContainsKey(BLOCK_MODEL_FILE_KEY) Then

@@ -9,6 +9,24 @@ Public Class BlockModelProperties2
     ''' </summary>
     Private m_OkPressed As Boolean
 
+    ''' <summary>The project's block model and its display: edits go live; closing without OK puts the old ones back.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        m_BlockModel = ActiveProject.BlockModel
+        m_ModelName = m_BlockModel.Id
+        m_DisplayParameters = ActiveProject.BlockModelDisplayParameters.Clone()
+        txt_name.Text = m_ModelName
+        Dim display = ActiveProject.BlockModelDisplayParameters
+        dbl_inset.DataBindings.Add("Value", display, NameOf(display.Inset), False, DataSourceUpdateMode.OnPropertyChanged)
+        sw_inset_absolute.DataBindings.Add("Value", display, NameOf(display.InsetIsAbsolute), False, DataSourceUpdateMode.OnPropertyChanged)
+        dbl_fill_opacity.DataBindings.Add("Value", display, NameOf(display.FillOpacity), False, DataSourceUpdateMode.OnPropertyChanged)
+        dbl_line_opacity.DataBindings.Add("Value", display, NameOf(display.LineOpacity), False, DataSourceUpdateMode.OnPropertyChanged)
+        sw_show_values.DataBindings.Add("Value", display, NameOf(display.ShowValues), False, DataSourceUpdateMode.OnPropertyChanged)
+        PopulateFieldCombo()
+        AddHandler FormClosed, AddressOf FormIsClosing
+    End Sub
+
     Public Sub cancelbuttonpressed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_cancel.Click
 
         Me.Close()

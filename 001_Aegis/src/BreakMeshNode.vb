@@ -20,6 +20,14 @@ Public Class BreakMeshNode
 
     Private _blast As Blast
 
+    ''' <summary>The tree node of a blast's break mesh.</summary>
+    Public Sub New(mesh As AegisMesh, blast As Blast)
+        MyBase.New()
+        _mesh = mesh
+        _blast = blast
+        If _mesh IsNot Nothing Then AddHandler _mesh.PropertyChanged, AddressOf OnSubNodePropertyChanged
+    End Sub
+
     Public Shared ReadOnly ADD_TO_DRAWING_COMMAND As String = My.Resources.UI_Strings.str_Add_Break_Mesh_To_Drawing
     Public Shared ReadOnly EXPORT_COMMAND As String = My.Resources.UI_Strings.str_Export1
     Public Shared ReadOnly PROPERTIES_COMMAND As String = My.Resources.UI_Strings.str_Properties

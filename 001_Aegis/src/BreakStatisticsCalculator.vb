@@ -789,6 +789,11 @@ Partial Public Class BreakStatisticsCalculator
 
         Private _last_annotated_data_point As AnnotatedDataValue
 
+        ''' <summary>An empty row (the row new values are typed into).</summary>
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         ''' <summary>A row holding the value, its comment and its time (cells 0, 1 and 2).</summary>
         Public Sub New(ByVal dataValue As AnnotatedDataValue)
             MyBase.New(dataValue.Value, dataValue.Comment, dataValue.TimeString)

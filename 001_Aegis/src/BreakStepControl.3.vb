@@ -54,9 +54,6 @@ Partial Public Class BreakStepControl
         dui_burden_overlap.DataBindings.Add(New Binding(SystemPropertyNames.DataValue, Controller, SystemPropertyNames.BurdenOverlap, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_burden_overlap.DataBindings.Add(New NegateBinding("", Controller, NameOf(Controller.CalculateBurdenOverlap)))
         dui_burden_overlap.DataBindings.Add(New Binding(NameOf(CalteNor.DoubleUnitInput3.IsInputReadOnly), Controller, NameOf(Controller.CalculateBurdenOverlap)))
-        ' The overlap input also receives the controller's Spacing through Other. The spacing
-        ' overlap input below gets the same value.
-        dui_burden_overlap.DataBindings.Add(New Binding(NameOf(CalteNor.DataUnitInput.Other), Controller, NameOf(Controller.Spacing)))
         dui_burden_overlap.DataBindings.Add(New NegateBinding(SystemPropertyNames.EnabledState, Controller, NameOf(Controller.CalculateBurdenOverlap)))
         dui_hole_spacing_overlap.PreventativeEndorse = AddressOf isNewSpacingOverlapValid
 
@@ -64,7 +61,6 @@ Partial Public Class BreakStepControl
         dui_hole_spacing_overlap.DataBindings.Add(New Binding(SystemPropertyNames.DataValue, Controller, SystemPropertyNames.SpacingOverlap, True, DataSourceUpdateMode.OnPropertyChanged))
         dui_hole_spacing_overlap.DataBindings.Add(New NegateBinding("", Controller, NameOf(Controller.CalculateSpacingOverlap)))
         dui_hole_spacing_overlap.DataBindings.Add(New Binding(NameOf(CalteNor.DoubleUnitInput3.IsInputReadOnly), Controller, NameOf(Controller.CalculateSpacingOverlap)))
-        dui_hole_spacing_overlap.DataBindings.Add(New Binding(NameOf(CalteNor.DataUnitInput.Other), Controller, NameOf(Controller.Spacing)))
         dui_hole_spacing_overlap.DataBindings.Add(New NegateBinding(SystemPropertyNames.EnabledState, Controller, NameOf(Controller.CalculateSpacingOverlap)))
 
         dui_charge_diameter.DataBindings.Clear()
@@ -115,13 +111,12 @@ Partial Public Class BreakStepControl
         CircleOverlapFigure1.DataBindings.Clear()
         ' The figure reads the controller's property changes directly, so it redraws whenever any
         ' bound design value changes.
-        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure.HoleDiameter), dui_hole_spacing_overlap, NameOf(CalteNor.DoubleUnitInput3.DisplayValue), True, DataSourceUpdateMode.OnPropertyChanged))
-        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure.ChargeDiameter), Controller, SystemPropertyNames.DataValue, True, DataSourceUpdateMode.OnPropertyChanged))
+        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure.TrueRadius), Controller, NameOf(BreakStepController.BreakRadius), True, DataSourceUpdateMode.OnPropertyChanged))
         CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure.TrueSpacing), Controller, SystemPropertyNames.Spacing, True, DataSourceUpdateMode.OnPropertyChanged))
         CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure.TrueBurden), Controller, SystemPropertyNames.Burden, True, DataSourceUpdateMode.OnPropertyChanged))
         CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure.SpacingOverlap), Controller, SystemPropertyNames.SpacingOverlap, True, DataSourceUpdateMode.OnPropertyChanged))
         CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure.BurdenOverlap), Controller, SystemPropertyNames.BurdenOverlap, True, DataSourceUpdateMode.OnPropertyChanged))
-        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure.SBRatio), Controller, SystemPropertyNames.CurrentPatternSBRatio, True, DataSourceUpdateMode.OnPropertyChanged))
+        CircleOverlapFigure1.DataBindings.Add(New Binding(NameOf(CircleOverlapFigure.Staggered), Controller, NameOf(BreakStepController.OverlapStaggered), True, DataSourceUpdateMode.OnPropertyChanged))
     End Sub
 
 #End Region
@@ -308,7 +303,7 @@ Partial Public Class BreakStepControl
         If String.IsNullOrEmpty(fileName2) Then Exit Sub
         ' The file is comma-delimited, while the copy buttons use tab or semicolon.
         Dim sb = break_table_to_delimiter_string(System.Convert.ToChar(","))
-        sb.Save(fileName2)
+        System.IO.File.WriteAllText(fileName2, sb.ToString())
     End Sub
     Private Sub copy_results_clipboard(delimiter_char As Char)
         Dim b = get_results_string(delimiter_char)
@@ -320,5 +315,38 @@ Partial Public Class BreakStepControl
         ' Only the main break model is copied. The variation results are not included.
         Return get_results_string(Controller.GetMainBreakModel(), delimiter_char)
     End Function
+
+    ''' <summary>The break of one model: a header line and the model's line.</summary>
+    Private Function get_results_string(model As UUBase.Common.Core.Break.BreakModel2, delimiter_char As Char) As Text.StringBuilder
+        Dim text As New Text.StringBuilder()
+        If model Is Nothing Then Return text
+        append_break_header(text, delimiter_char)
+        append_break_row(text, delimiter_char, BreakStepController.Title, model)
+        Return text
+    End Function
+
+    ''' <summary>The break table: a header line and one line per rock strength variation.</summary>
+    Private Function break_table_to_delimiter_string(delimiter_char As Char) As Text.StringBuilder
+        Dim text As New Text.StringBuilder()
+        Dim breaks = Controller.GetBreakModelVariations()
+        If breaks Is Nothing OrElse breaks.Count = 0 Then Return text
+        append_break_header(text, delimiter_char)
+        For Each variation In breaks
+            append_break_row(text, delimiter_char, variation.Key, variation.Value)
+        Next
+        Return text
+    End Function
+
+    Private Shared Sub append_break_header(text As Text.StringBuilder, delimiter_char As Char)
+        text.AppendLine(String.Join(delimiter_char, {String.Empty, My.Resources.UI_Strings.str_Crush, My.Resources.UI_Strings.str_Shatter,
+                                                     My.Resources.UI_Strings.str_Minimum3, My.Resources.UI_Strings.str_Pattern, My.Resources.UI_Strings.str_Maximum3}))
+    End Sub
+
+    ''' <summary>Crush, shatter, minimum, pattern and maximum tonnages of one break.</summary>
+    Private Shared Sub append_break_row(text As Text.StringBuilder, delimiter_char As Char, name As String, b As UUBase.Common.Core.Break.BreakModel2)
+        If b Is Nothing Then Return
+        text.AppendLine(String.Join(delimiter_char, {name, b.CrushZoneTonnage.ToString(), b.ShatterZoneTonnage.ToString(),
+                                                     b.MinimumBreakTonnage.ToString(), b.PatternBreakTonnage.ToString(), b.MaximumBreakTonnage.ToString()}))
+    End Sub
 
 End Class

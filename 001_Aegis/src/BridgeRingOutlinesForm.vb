@@ -86,6 +86,31 @@ Public Class BridgeRingOutlinesForm
     Private KeyMeshType As String
     Private KeyIntersectionLocation As String
 
+    ''' <summary>Bridged outlines of the ring set's rings; the last choices come back from the settings' string map.</summary>
+    Public Sub New(globalSettings As GlobalSettings, ringSet As RingSet)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _outlineMeshes = New List(Of UU_CAD.CADMesh)
+        KeyCollarOffset = Name & "." & NameOf(GenerateRingOutlineController.CollarOffset)
+        KeyToeOffset = Name & "." & NameOf(GenerateRingOutlineController.ToeOffset)
+        KeyLeftOffset = Name & "." & NameOf(GenerateRingOutlineController.LeftOffset)
+        KeyRightOffset = Name & "." & NameOf(GenerateRingOutlineController.RightOffset)
+        KeySlotOffset = Name & ".SlotOffset"
+        KeyIncludeSlot = Name & "." & NameOf(GenerateRingOutlineController.IncludeSlot)
+        KeyExtendToMesh = Name & "." & NameOf(GenerateRingOutlineController.ExtendToMesh)
+        KeyLimitToStopeLimit = Name & "." & NameOf(GenerateRingOutlineController.LimitToStopeLimit)
+        KeyMeasureFrom = Name & "." & NameOf(GenerateRingOutlineController.MeasureFrom)
+        KeyLeftRightOffsetMode = Name & "." & NameOf(GenerateRingOutlineController.LeftRightOffsetMode)
+        KeyMeshType = Name & "." & NameOf(GenerateRingOutlineController.MeshTypeToTrace)
+        KeyIntersectionLocation = Name & "." & NameOf(GenerateRingOutlineController.IntersectionLocation)
+        Controller = New BridgeRingOutlinesController() With {
+            .GenerateOutlineController = New GenerateRingOutlineController() With {
+                .Ringset = ringSet,
+                .Meshes = New AegisMeshList(globalSettings.ActiveProject.CADMeshes.OfType(Of AegisMesh)())}}
+        ReadRingOutlineDictionary()
+        BridgeRingOutlinesControl1.Initialize(Controller, globalSettings)
+    End Sub
+
     ''' <summary>
     ''' Any close other than OK, including the window close box, removes the previewed meshes from
     ''' the project. OK sets DialogResult before closing, so its meshes stay.

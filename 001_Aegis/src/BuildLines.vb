@@ -27,6 +27,22 @@ Public Class BuildLines
     Private _selected_ring_nodes As HashSet(Of LightProjectTree.RingNode)
     Private _constructed_lines As List(Of AegisPath)
 
+    ''' <summary>Lines built through points picked on rings; the rings shown are copies of the active scenario's.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _selected_ring_nodes = New HashSet(Of LightProjectTree.RingNode)
+        _constructed_lines = New List(Of AegisPath)
+        update_scenarios()
+        Dim activeIndex = _global.ActiveProject.Scenarios.ToList().IndexOf(_global.ActiveProject.ActiveScenario)
+        If activeIndex >= 0 Then ScenariosTree.UpdateTree(_scenarios(activeIndex))
+        SetBindings()
+        create_polyline_grid_columns()
+        create_polyline_grid_rows(_constructed_lines)
+        UpdateUI()
+        AddHandler HelpButtonClicked, AddressOf BuildLines_HelpButtonClicked
+    End Sub
+
     ''' <summary>
     ''' These strings are the keys for saved layouts. Changing them leaves earlier saved sizes
     ''' unread.

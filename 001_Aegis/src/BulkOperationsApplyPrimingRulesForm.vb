@@ -12,6 +12,21 @@ Public Class BulkOperationsApplyPrimingRulesForm
     Private _okClicked As Boolean = False
     Private _executedCommands As Stack(Of IUndoableCommand)
 
+    ''' <summary>
+    ''' The priming rules of the active scenario's active ring set, with the database's primers and
+    ''' detonators to choose from in the rules.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, primers As List(Of Primer), detonators As List(Of Detonator))
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _rings = globalSettings?.ActiveProject?.ActiveScenario?.ActiveRingSet
+        _executedCommands = New Stack(Of IUndoableCommand)
+        PrimingRuleGrid1.Controller.IsProjectMetric = globalSettings?.ActiveProject IsNot Nothing AndAlso globalSettings.ActiveProject.Metric
+        PrimingRuleGrid1.Controller.Primers = primers
+        PrimingRuleGrid1.Controller.Detonators = detonators
+        If _rings IsNot Nothing Then SelectableRingsStopesTree2.UpdateTree(_rings, False)
+    End Sub
+
     Private Sub LoadFromStringMap()
         PrimingRuleGrid1.LoadFromStringMap(_global.StringMap)
     End Sub

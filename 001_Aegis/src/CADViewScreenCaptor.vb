@@ -28,6 +28,16 @@ Public Class CADViewScreenCaptor
     ''' </summary>
     Public Property CapturedImage As Image
 
+    ''' <summary>
+    ''' The capture window of a report's CAD image: the viewport shows copies of the open project's
+    ''' scenarios (ring sets and rings), so the project's own entities stay in the main viewport.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        Scenarios = If(globalSettings?.ActiveProject Is Nothing, New List(Of Scenario), _DeepCopy(globalSettings.ActiveProject.Scenarios))
+    End Sub
+
     Private Sub _InitializeBinding()
         With _globalBindings.BindingProperty("cad")
             .Add(CadViewport, NameOf(CADViewportControl.BackColor), NameOf(CADViewportControl.BackColor))
@@ -38,9 +48,6 @@ Public Class CADViewScreenCaptor
             .Add(CadViewport, NameOf(CADViewportControl.DisplayHints), NameOf(CADViewportControl.DisplayHints))
             .Add(CadViewport, NameOf(CADViewportControl.HintWindowTextColor), NameOf(CADViewportControl.HintWindowTextColor))
             .Add(CadViewport, NameOf(CADViewportControl.HintWindowBackgroundColor), NameOf(CADViewportControl.HintWindowBackgroundColor))
-            .Add(CadViewport, CADViewportControl.AxesTripodFontProperty.Name, CADViewportControl.AxesTripodFontProperty.Name)
-            .Add(CadViewport, CADViewportControl.AxesTripodColorProperty.Name, CADViewportControl.AxesTripodColorProperty.Name)
-            .Add(CadViewport, CADViewportControl.AxesBoxColorProperty.Name, CADViewportControl.AxesBoxColorProperty.Name)
             .Add(CadViewport, NameOf(CADViewportControl.ViewportTextFont), NameOf(CADViewportControl.ViewportTextFont))
             .Add(CadViewport, NameOf(CADViewportControl.ViewportTextInsideColor), NameOf(CADViewportControl.ViewportTextInsideColor))
             .Add(CadViewport, NameOf(CADViewportControl.ViewportTextOutlineColor), NameOf(CADViewportControl.ViewportTextOutlineColor))

@@ -4,6 +4,15 @@ Imports Aegis.Extensions
 Public Class ChangeReferenceLine
     Private selectedReferenceLine As AegisPath
 
+    ''' <summary>Picks another path of the project as the active ring set's reference line.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        fillComboBox()
+        okButton.Enabled = False
+        AddHandler HelpButtonClicked, AddressOf ChangeAlterReferenceLine_HelpRequested
+    End Sub
+
     Private Sub fillComboBox()
 
         ' Only AegisPath entries not already used as a reference line are listed; the typed Select

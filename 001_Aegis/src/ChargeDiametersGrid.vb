@@ -149,7 +149,7 @@ Partial Public Class ChargeDiametersGrid
     ''' <summary>
     ''' The rows exist only once binding completes, so styling cannot run earlier in UpdateGrid.
     ''' </summary>
-    Private Sub ChargeDensitiesGrid_PrimaryGridDataBindingComplete(sender As Object, e As EventArgs) Handles Me.PrimaryGridDataBindingComplete
+    Private Sub ChargeDensitiesGrid_PrimaryGridDataBindingComplete(sender As Object, e As EventArgs) Handles Me.DataBindingComplete
         UpdateEnabledCells()
         AddHandler _diameters.ListChanged, AddressOf _diameters_ListChanged
     End Sub

@@ -468,7 +468,7 @@ Public Class ChargeGridViewModel
     ''' ignored here.
     ''' </summary>
     Private Sub OnObservedCollectionPropertyChanged(sender As Object, e As PropertyChangedEventArgs)
-        If e.PropertyName = NameOf(BasicColumnDisplaySettings.SortOrder) Then
+        If e.PropertyName = "SortOrder" Then
             RaiseEvent SortingOrderUpdated()
         End If
     End Sub

@@ -2,6 +2,15 @@ Public Class ChargesGridSettingsForm
 
     Dim m_settings As ChargeGridSettings
 
+    ''' <summary>The options of the charges table.</summary>
+    Public Sub New(global_settings As GlobalSettings, settings As ChargeGridSettings)
+        MyBase.New(global_settings)
+        InitializeComponent()
+        m_settings = settings
+        _subSections.Add(New ChargesGridSettingsSection(global_settings, settings))
+        AddControls()
+    End Sub
+
     Protected Overrides Function EnableRunTimeTabOrder() As Boolean
         Return False
     End Function

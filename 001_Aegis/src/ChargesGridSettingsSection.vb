@@ -3,6 +3,16 @@ Imports DevComponents.DotNetBar
 
 Public Class ChargesGridSettingsSection
 
+    ''' <summary>The charges table's page of the options: units, rows shown, the prompt, and its columns.</summary>
+    Public Sub New(global_settings As GlobalSettings, settings As ChargeGridSettings)
+        MyBase.New(global_settings, settings)
+        InitializeComponent()
+        m_settings = settings
+        m_disable_list = New ChargesGridSettingsSectionDisabler(settings)
+        InitializeControlData()
+        AddHandler settings.PropertyChanged, AddressOf HandleSettingsChanged
+    End Sub
+
 #Region "Base Class Methods"
 
     Public Overrides Function GetRootNode() As Node
@@ -92,6 +102,10 @@ Public Class ChargesGridSettingsSection
     Private Class ChargesGridSettingsSectionDisabler
 
         Private m_settings As ChargeGridSettings
+
+        Public Sub New(settings As ChargeGridSettings)
+            m_settings = settings
+        End Sub
 
         Public Sub SetUnits(value As Integer)
             If m_settings IsNot Nothing Then

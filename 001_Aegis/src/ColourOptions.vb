@@ -180,4 +180,40 @@ Public Class ColourOptions
         ChooseHoleColor()
     End Sub
 
+    ''' <summary>
+    ''' Edits three properties of the theme, named by the caller: a colour, a dash style and a
+    ''' size (e.g. SurveyedHoleColor, SurveyedHoleLineStyle, SurveyedHoleScale). Changes go to the
+    ''' theme at once; Cancel puts the values found at opening back.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, title As String, colourPropertyName As String, dashStylePropertyName As String, sizePropertyName As String)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        Text = title
+        _colourPropertyName = colourPropertyName
+        _dashStylePropertyName = dashStylePropertyName
+        _sizePropertyName = sizePropertyName
+        _originalColour = CType(CallByName(_global.Theme, _colourPropertyName, CallType.Get), Color)
+        _originalDashStyle = CType(CallByName(_global.Theme, _dashStylePropertyName, CallType.Get), System.Drawing.Drawing2D.DashStyle)
+        _originalSize = CSng(CallByName(_global.Theme, _sizePropertyName, CallType.Get))
+
+        HoleColor = _originalColour
+        HoleColorComboBox.SelectedColor = Color.FromArgb(_originalColour.R, _originalColour.G, _originalColour.B)
+        OpacityInput.Value = (CInt(_originalColour.A) * 100) \ 255
+        HoleLineStyle = _originalDashStyle
+        HoleLineStyleComboBox.SelectedDashStyle = _originalDashStyle
+        HoleScale = _originalSize
+        HoleScaleTextBox.Value = _originalSize
+        AddHandler PropertyChanged, AddressOf ColourOptions_Object_PropertyChanged
+        AddHandler PropertyChanged, AddressOf ApplyToTheme
+    End Sub
+
+    ''' <summary>Writes the edited value to the theme property it stands for.</summary>
+    Private Sub ApplyToTheme(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
+        Select Case e.PropertyName
+            Case PI_HOLECOLOR : CallByName(_global.Theme, _colourPropertyName, CallType.Set, HoleColor)
+            Case PI_HOLELINESTYLE : CallByName(_global.Theme, _dashStylePropertyName, CallType.Set, HoleLineStyle)
+            Case PI_HOLESCALE : CallByName(_global.Theme, _sizePropertyName, CallType.Set, HoleScale)
+        End Select
+    End Sub
+
 End Class

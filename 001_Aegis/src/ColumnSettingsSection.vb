@@ -14,6 +14,15 @@ Public Class ColumnSettingsSection
         InitializeComponent()
     End Sub
 
+    ''' <summary>The columns page of a table's options: visibility, digits, trailing zeros and unit of the chosen columns.</summary>
+    Public Sub New(global_settings As GlobalSettings, settings As IContainListOfColumnSettings)
+        MyBase.New(global_settings, settings)
+        InitializeComponent()
+        _list_of_columns = settings
+        _view_model = New ColumnSettingsSectionViewModel(settings)
+        InitializeTree()
+    End Sub
+
     Public Overrides Function GetRootNode() As DevComponents.AdvTree.Node
         Return node_root
     End Function

@@ -9,6 +9,11 @@ Public Class CommentsNode
      Dim _attached_object
      Dim _global_settings As GlobalSettings
 
+     Public Sub New(attachedObject As Object, globalSettings As GlobalSettings)
+        _attached_object = attachedObject
+        _global_settings = globalSettings
+     End Sub
+
      Public Overrides ReadOnly Property AllowDelete As Boolean
         Get
            ' Without settings the node is treated as read-only.

@@ -38,6 +38,17 @@ Public Class ComparisonForm2
     Private _initialized As Boolean
     Private _leftmeshes As List(Of AegisMesh)
     Private _rightmeshes As List(Of AegisMesh)
+
+    ''' <summary>Views one comparison of the project; it opens only with an analyzer licence (Form_Load).</summary>
+    Public Sub New(globalSettings As GlobalSettings, comparison As Comparison)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _comparison = comparison
+        _analyzerDetected = globalSettings.HasAnalyzerLicense
+        _syncContextForeground = SynchronizationContext.Current
+        AddHandler Load, AddressOf Form_Load
+        AddHandler FormClosing, AddressOf ComparisonForm2_FormClosing
+    End Sub
     Private _compareComplete As Boolean
     ''' <summary>
     ''' A new thread is created for every run, because a .NET Thread can only be started once.

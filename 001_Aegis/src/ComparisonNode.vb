@@ -14,6 +14,13 @@ Public Class ComparisonNode
     Private _comparison As Comparison
     Private _globalSettings As GlobalSettings
 
+    Public Sub New(comparison As Comparison, globalSettings As GlobalSettings)
+        MyBase.New()
+        _comparison = comparison
+        _globalSettings = globalSettings
+        If _comparison IsNot Nothing Then AddHandler _comparison.PropertyChanged, AddressOf OnComparisonUpdated
+    End Sub
+
     Public ReadOnly Property Comparison As Comparison
         Get
             Return _comparison

@@ -30,6 +30,12 @@ Public Class ComparisonTableItem : Inherits CustomTableItem
     ''' Expects _project to be set, which populate checks first. With no comparisons this
     ''' returns an empty array, leaving only the heading row.
     ''' </summary>
+    ''' <summary>Whether the licence of the program allows scenario comparisons (no licence: no).</summary>
+    Private Function HasComparisonLicense() As Boolean
+        Dim license = _project?.GlobalSettings?.License
+        Return license IsNot Nothing AndAlso license.AllowComparisons
+    End Function
+
     Protected Overridable Function getRows() As String()()
         Dim rows As List(Of String()) = Nothing
         If True Then
@@ -46,7 +52,7 @@ Public Class ComparisonTableItem : Inherits CustomTableItem
                 For i = 0 To _headers.Count - 1
                     ' Without a licence the row count still matches the comparisons, but every
                     ' cell is blank except the notice.
-                    If LicenseStatus.IsLicensed() Then
+                    If HasComparisonLicense() Then
                         row(i) = DirectCast(_headers(i), ComparisonTableHeader).getValue(comparison, _project.Metric)
                     Else
                         ' The notice goes only in the first cell of the first comparison.

@@ -8,6 +8,15 @@ Public Class ComparisonUpdateProgress
     Dim thread As Threading.Thread
     Dim threadSynchronizationContext As System.Threading.SynchronizationContext
     Private _Report As Report
+
+    ''' <summary>Brings the project's out-of-date comparisons up to date once shown; the report (if any) opens afterwards.</summary>
+    Public Sub New(globalSettings As GlobalSettings, report As Report)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _Report = report
+        AddHandler Shown, AddressOf updateComparisonsButtonClicked
+        AddHandler FormClosing, AddressOf Form_Close
+    End Sub
     ''' <summary>
     ''' Closing is how the user aborts. The close handler then cancels the worker.
     ''' </summary>

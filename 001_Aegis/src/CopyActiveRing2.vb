@@ -149,12 +149,12 @@ Public Class CopyActiveRing2
       If selectedRings IsNot Nothing AndAlso selectedRings.Count <> 0 Then
         ' Each point goes through the source ring's matrix and then the destination ring's
         ' inverse, which places it in the destination ring's position.
-        Dim matrix As UUBase.Matrix4 = RingEntityCalculations.GetTransformationMatrix(activeRing)
+        Dim matrix As UUBase.Matrix4 = UUBase.Common.Math.Geometry.Plane3Extensions.GetTransformationMatrix(activeRing.Ring.plane, activeRing.ReferencePoint)
         ' update ring geometry of selected rings with geometry from active ring
         Dim state = activeRing.EditState
         For Each destRing As RingEntity In selectedRings
           If destRing.Ring IsNot Nothing Then
-            Dim inverseMatrix = RingEntityCalculations.GetInverseTransformationMatrix(destRing)
+            Dim inverseMatrix = UUBase.Common.Math.Geometry.Plane3Extensions.GetInverseTransformationMatrix(destRing.getPlane(), destRing.ReferencePoint)
             ' remove all holes from dest ring
             If Not PreserveHolesCheckBox.Checked Then
               ' Without the preserve option, existing holes and the slot are discarded. With it,

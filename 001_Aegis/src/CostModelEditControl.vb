@@ -4,6 +4,16 @@ Public Class CostModelEditControl
     Private m_Model As CostModel
     Private m_Rules As BindingList(Of CostRule)
 
+    ''' <summary>The grid of the model's cost rules; the rules list follows the model's rules.</summary>
+    Public Sub New(model As CostModel)
+        InitializeComponent()
+        m_Model = model
+        m_Rules = New BindingList(Of CostRule)(model.CostRules.ToList())
+        AddHandler model.CostRules.CollectionChanged, AddressOf m_Rules_ListChanged
+        AddHandler model.PropertyChanged, AddressOf m_Model_PropertyChanged
+        CostModelSupergrid1.SetDataSource(m_Rules, model)
+    End Sub
+
     ''' <summary>
     ''' Mirrors changes into m_Rules, adds before removals; non-CostRule items are skipped. Add does
     ''' not check for duplicates, and Remove drops only the first match.

@@ -29,6 +29,25 @@ Public Class CostModelManagedItem
     Private _costModelEditControl As CostModelEditControl
     Private _costRuleBindingList As BindingList(Of CostRule)
 
+    ''' <summary>
+    ''' A cost model and its file. With no model given, the file is read if it exists, else a new
+    ''' model is made. A copy is kept as the original, so NeedsSave is False until an edit.
+    ''' </summary>
+    Public Sub New(filename As String, model As CostModel)
+        If model Is Nothing Then
+            If Not String.IsNullOrEmpty(filename) AndAlso File.Exists(filename) Then
+                Using fileStream As New FileStream(filename, FileMode.Open, FileAccess.Read)
+                    model = New CostModel(fileStream)
+                End Using
+            Else
+                model = New CostModel()
+            End If
+        End If
+        _currentCostModel = model
+        Me.Filename = filename
+        _originalCostModel = _currentCostModel.Clone()
+    End Sub
+
     Public ReadOnly Property CostModelItem As CostModel
         Get
             Return _currentCostModel

@@ -285,8 +285,8 @@ Partial Public Class CostModelManager
                                                         costModelsNode)
 
             If saveNode Is Nothing Then
-                ' If no node exists yet, nodes for the path are created; Nothing here means the
-                ' file lies outside the cost model tree.
+                ' If no node exists yet, the tree is read again from the folders and searched;
+                ' Nothing here means the file lies outside the cost model tree.
                 saveNode = SelectPathNode(saveFile)
             End If
             If saveNode Is Nothing Then
@@ -309,6 +309,16 @@ Partial Public Class CostModelManager
         End If
 
     End Sub 'cmi_save_as_Click
+
+    ''' <summary>
+    ''' Save As inside the tree: a copy of the model becomes a new model of that file under the
+    ''' folder node (replacing one of the same file) and is written.
+    ''' </summary>
+    Private Sub HandleSaveAs(saveNode As Node, saveFile As String, model As CostModel)
+        AddNewCostModel(saveNode, saveFile, model.Clone())
+        Dim savedNode As Node = SelectFileNode(saveFile)
+        If savedNode IsNot Nothing Then CType(savedNode.Tag, CostModelManagedItem).Save()
+    End Sub
 
     ''' <summary>
     ''' Handles deletion of selected cost models.

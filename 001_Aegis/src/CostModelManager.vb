@@ -50,4 +50,24 @@ Partial Public Class CostModelManager
     'The Actual Path of This template as stored in the AegisAddIns Folder
     Dim TemplateFolderPath As String
 
+    ''' <summary>
+    ''' The cost model manager: the tree of the cost model files under the cost models folder and a
+    ''' tab with the rules of each model opened. The currency symbol is remembered in the settings'
+    ''' string map under the settings' currency key.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _CurrencyString = GlobalSettings.CURRENCY_CHARACTER_PROPERTY_IDENTIFIER
+        ajzp = GlobalSettings.CURRENCY_CHARACTER_PROPERTY_IDENTIFIER
+        SetupTree()
+        CreateFilesFromFolder(ProjectConstants.CostModelsPath, costModelsNode)
+        costModelsNode.Expand()
+        AddHandler Me.FormClosing, AddressOf CostModelManager_FormClosing
+        AddHandler btn_add_detonators.Click, AddressOf CostMetricsAddDatabaseItem
+        AddHandler btn_save.Click, AddressOf SaveSelectedCostModel
+        AddHandler btn_save_as.Click, AddressOf cmi_save_as_Click
+        costModel_PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(String.Empty))
+    End Sub
+
 End Class

@@ -17,10 +17,10 @@ Public Class CostModelSupergrid
     ''' Only Add actions are handled; NewItems is Nothing for resets, so those pass through
     ''' untouched. New rows are marked dirty so they show the dirty marker before any edit.
     ''' </summary>
-    Private Sub OnRowsCollectionChangedHandler(sender As Object, e As NotifyCollectionChangedEventArgs)
+    Private Sub OnRowsCollectionChangedHandler(sender As Object, e As System.Collections.Specialized.NotifyCollectionChangedEventArgs)
 
         If Not e.NewItems Is Nothing Then
-            If e.Action = NotifyCollectionChangedAction.Add Then
+            If e.Action = System.Collections.Specialized.NotifyCollectionChangedAction.Add Then
                 Dim r As GridRow
                 For Each g As Object In e.NewItems
                     r = TryCast(g, GridRow)
@@ -232,11 +232,11 @@ Public Class CostModelSupergrid
         CType(Grid.Title, GridTextRow).RowHeight = 50
         Grid.DefaultRowHeight = 25
 
-        Grid.Columns.Add(New GridColumn(My.Resources.UI_Strings.str_Group) With {.EditorType = GetType(GridInputUniqueCostRuleInputIronString), .HeaderText = My.Resources.UI_Strings.str_Group, .DataPropertyName = "Group", .ResizeMode = ColumnResizeMode.AutoSizeAllCells})
+        Grid.Columns.Add(New GridColumn(My.Resources.UI_Strings.str_Group) With {.EditorType = GetType(GridTextBoxXEditControl), .HeaderText = My.Resources.UI_Strings.str_Group, .DataPropertyName = "Group", .ResizeMode = ColumnResizeMode.AutoSizeAllCells})
 
-        Grid.Columns.Add(New GridColumn(My.Resources.UI_Strings.str_Name1) With {.EditorType = GetType(GridInputUniqueCostRuleInputIronString), .HeaderText = My.Resources.UI_Strings.str_Name1, .DataPropertyName = "Name", .ResizeMode = ColumnResizeMode.AutoSizeAllCells})
+        Grid.Columns.Add(New GridColumn(My.Resources.UI_Strings.str_Name1) With {.EditorType = GetType(GridTextBoxXEditControl), .HeaderText = My.Resources.UI_Strings.str_Name1, .DataPropertyName = "Name", .ResizeMode = ColumnResizeMode.AutoSizeAllCells})
         'add at end
-        _col = New GridColumn(My.Resources.UI_Strings.str_Value) With {.HeaderText = String.Format(My.Resources.UI_Strings.str_Value2, cost_model.CurrencySymbol), .DataPropertyName = "Value", .EditorType = GetType(Aegis.CostValueFormEditControl), .ResizeMode = ColumnResizeMode.AutoSizeAllCells}
+        _col = New GridColumn(My.Resources.UI_Strings.str_Value) With {.HeaderText = String.Format(My.Resources.UI_Strings.str_Value2, cost_model.CurrencySymbol), .DataPropertyName = "Value", .EditorType = GetType(GridDoubleInputEditControl), .ResizeMode = ColumnResizeMode.AutoSizeAllCells}
         _col.CellStyles.Default.Alignment = Style.Alignment.MiddleRight
 
         Grid.Columns.Add(_col)

@@ -4,6 +4,10 @@ Public Class CostsAppliedNode
 
     Private m_Scenario As Scenario
 
+    Public Sub New(scenario As Scenario)
+        m_Scenario = scenario
+    End Sub
+
     Public Overrides ReadOnly Property AllowDelete As Boolean
         Get
             ' Returns False when the scenario, project or global settings is missing, so the node

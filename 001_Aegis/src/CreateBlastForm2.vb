@@ -54,6 +54,57 @@ Public Class CreateBlastForm2
     End Sub
 
     ''' <summary>
+    ''' Sequencing and timing of the blast given, or of a new blast of the active scenario (with
+    ''' the project's sequencing and timing parameters) when none is given. The charges' blast ids
+    ''' are recorded first; every close but OK puts them back and takes a new blast out again.
+    ''' </summary>
+    Public Sub New(ByVal globalSettings As GlobalSettings, ByVal blast As Blast)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        Dim scenario As Scenario = _global.ActiveProject.ActiveScenario
+        _global.InteractionObject.EventSuppressionBegin(ProjectInteractionObject.SupppresionEventType.PrimingPointPropertyChanged)
+        resetBlastSequence()
+        Me.cancelled = True
+        Me.previouslyActiveBlast = scenario.ActiveBlast
+        If blast Is Nothing Then
+            blast = New Blast(scenario.GetUniqueBlastName()) With {.Color = scenario.GetNextBlastColor()}
+            blast.SequencingParameters = _global.ActiveProject.SequencingParameters.Clone
+            blast.TimingParameters = _global.ActiveProject.TimingParameters.Clone
+            scenario.Blasts.Add(blast)
+            scenario.ActiveBlast = blast
+            Me.clonedBlast = blast
+        End If
+        Me.blst = blast
+        Me.m_sequencingAndTiming = New SequencingAndTimingModule(blast, blast.Index)
+
+        Me.BlastSequenceControl1.Scenario = scenario
+        Me.BlastSequenceControl1.SequencingAndTimingModule = m_sequencingAndTiming
+        Me.BlastSequenceControl1.SequencingParameters = blast.SequencingParameters
+        Me.BlastSequenceControl1.TimingParameters = blast.TimingParameters
+        Me.BlastTimingControl1.Scenario = scenario
+        Me.BlastTimingControl1.Blast = blast
+        Me.BlastTimingControl1.BlastId = blast.Index
+
+        ' The delay fields and the two check boxes edit the blast's timing (TimingParameters holds
+        ' no delay between primers, so that field stays unbound).
+        m_bindingContainer = New Databinding.RecursiveDataBindingController(blast)
+        m_bindingContainer.add(automaticTimingCheckbox, NameOf(blast.AutomaticTiming))
+        With m_bindingContainer.BindingProperty(NameOf(blast.TimingParameters))
+            .add(startingDelayField, NameOf(blast.TimingParameters.StartDelay))
+            .add(delayBetweenHolesField, NameOf(blast.TimingParameters.InterholeDelay))
+            .add(delayBetweenRowsField, NameOf(blast.TimingParameters.InterrowDelay))
+            .add(delayBetweenDecksField, NameOf(blast.TimingParameters.InterdeckDelay))
+            .add(calculatePrimerDelayCheckbox, NameOf(blast.TimingParameters.CalculatePrimerDelay))
+        End With
+        setBlastControlsDisplay()
+
+        AddHandler blast.SequencingParameters.PropertyChanged, AddressOf sequencingParameters_PropertyChanged
+        AddHandler blast.TimingParameters.PropertyChanged, AddressOf timingParameters_PropertyChanged
+        AddHandler BlastSequenceControl1.Paint, AddressOf blastSequenceControl_Paint
+        AddHandler FormClosed, Sub() m_bindingContainer.Dispose()
+    End Sub
+
+    ''' <summary>
     ''' Shows the stored sequencing and timing codes as radio buttons. The CheckedChanged handlers
     ''' below write the same codes back, so each number must mean the same thing in both places.
     ''' </summary>

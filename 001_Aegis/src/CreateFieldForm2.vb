@@ -352,7 +352,7 @@ Public Class CreateFieldForm2
     Private Sub ComputeButton_Click(sender As Object, e As EventArgs)
         PrepareBlastForComputation(Me, _blast)
         ' An empty blast leaves computation off, so later setter changes still start nothing.
-        If BlastExtensions.IsEmpty(_blast) Then
+        If _blast.IsEmpty() Then
             Exit Sub
         End If
 
@@ -465,10 +465,10 @@ Public Class CreateFieldForm2
     Private Sub warningLabel_LinkClicked(sender As Object, e As DevComponents.DotNetBar.MarkupLinkClickEventArgs) Handles WarningLabel1.LinkClicked
         Dim linkString As String = e.HRef
         Select Case linkString
-            Case Aegis.constWireFrameLink
+            Case NotificationLabel.ID_HelpLink
                 AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_WIREFRAME_ISSUES)
                 Exit Select
-            Case Aegis.constInvalidMeshesLink
+            Case NotificationLabel.ID_InvalidLink
                 Dim meshesWithErrors As Aegis.MeshPropertiesForm = New Aegis.MeshPropertiesForm(_global, voidMeshes, My.Resources.UI_Strings.str_Invalid_Meshes)
                 meshesWithErrors.Show(Me)
                 Exit Select
@@ -684,7 +684,7 @@ Public Class CreateFieldForm2
                                                                         ' in place of the progress bar, and its links are
                                                                         ' handled in warningLabel_LinkClicked.
                                                                         If vrd.ErrorMeshes.Count > 0 Then
-                                                                            warningMessage = String.Format(My.Resources.UI_Strings.str_The_field_was_generated_using_an_href, Aegis.constInvalidMeshesLink, Aegis.constWireFrameLink)
+                                                                            warningMessage = String.Format(My.Resources.UI_Strings.str_The_field_was_generated_using_an_href, NotificationLabel.ID_InvalidLink, NotificationLabel.ID_HelpLink)
                                                                             Me.showCancellationMessage(False, warningMessage, NotificationLabel.ImageType.Warning)
                                                                             Return
                                                                         End If

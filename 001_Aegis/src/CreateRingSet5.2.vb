@@ -21,11 +21,6 @@ Partial Public Class CreateRingSet5
 
     Private outputRingSet As RingSet
 
-    Private activeDrill As DrillRig
-    Private activeMesh As AegisMesh
-    Private activeReferenceLine As AegisPath
-    Private activeTargetLine As AegisPath
-    Private activeOffsetLine As AegisPath
 
     Private selectedExistingScenario As Scenario
     ''' <summary>
@@ -66,7 +61,7 @@ Partial Public Class CreateRingSet5
         'ChargeParametersControl
 
         ControlExtensions.Initialize(ChargesParametersControl.chargeDiameterDoubleUnitInput3Textbox,
-                                     New LengthConverter(ConverterBase.PropertyType.SmallDisplayDigit),
+                                     New LengthConverter(0),
                                      0, 2, _global.ActiveProject.Metric, 2)
 
         ControlExtensions.Initialize(ChargesParametersControl.plugDistanceDoubleUnitInput3Textbox,
@@ -159,7 +154,7 @@ Partial Public Class CreateRingSet5
 
         ' The preview for the old mode is cleared before any state changes, so it is never drawn
         ' alongside the new mode's preview.
-        ClearPlacementPreview()
+        removeRingSet()
 
         Select Case CType(AddRingParametersControl.placementTypeCombobox.SelectedEnumValue, AddRingParametersControl.PlacementType)
             Case AddRingParametersControl.PlacementType.BurdenDistance
@@ -184,7 +179,17 @@ Partial Public Class CreateRingSet5
         ' The control layout and preview are refreshed only after placementMode and
         ' useExistingRings hold the new mode, because both read it.
         AddRingParametersControl.UpdateControlsWithPlacementType()
-        UpdatePreview()
+        regenerateRingSet()
+    End Sub
+
+    ''' <summary>
+    ''' Burden-distance placement: the rings are laid out along the reference line at the burdens
+    ''' again, no longer copied from the rings chosen before; the panels follow the rig.
+    ''' </summary>
+    Private Sub InitializeBurdenDistanceMode()
+        _copyFromExistingRings = False
+        _rings = New List(Of RingEntity)()
+        UpdateParameterControlsEnabled()
     End Sub
 
     ''' <summary>
@@ -222,15 +227,15 @@ Partial Public Class CreateRingSet5
                 ' If Custom is set but no angle is stored, the combobox keeps its current
                 ' selection.
                 If _global.ActiveProject.CustomDrillDirectionAngle IsNot Nothing Then
-                    SetStartAngle(_global.ActiveProject.CustomDrillDirectionAngle.StartAngle)
+                    _DrillDirection_StartAngle = _global.ActiveProject.CustomDrillDirectionAngle.StartAngle
                     If _global.ActiveProject.CustomDrillDirectionAngle.UseEndAngle Then
                         RingSetParametersControl.drillDirectionCombobox.SelectedEnumValue = RingSetParametersControl.DrillDirection.CustomStartEndAngle
-                        SetEndAngle(_global.ActiveProject.CustomDrillDirectionAngle.EndAngle)
+                        _DrillDirection_EndAngle = _global.ActiveProject.CustomDrillDirectionAngle.EndAngle
                     Else
                         RingSetParametersControl.drillDirectionCombobox.SelectedEnumValue = RingSetParametersControl.DrillDirection.CustomAngle
                         ' With a single custom angle, the end angle is set to the start angle so
                         ' both angle inputs agree.
-                        SetEndAngle(_global.ActiveProject.CustomDrillDirectionAngle.StartAngle)
+                        _DrillDirection_EndAngle = _global.ActiveProject.CustomDrillDirectionAngle.StartAngle
                     End If
                 End If
             Case Else
@@ -251,12 +256,12 @@ Partial Public Class CreateRingSet5
 
         If _global.ActiveProject.Drill IsNot Nothing Then
             ' The rig is looked up through the drill provider by UniqueID and ID. If the provider
-            ' returns Nothing, activeDrill and the control's drill stay as they were.
+            ' returns Nothing, _Drill and the control's drill stay as they were.
             Dim drillIdentification As New DisplayProviderIdentification(_global.ActiveProject.Drill.UniqueID, _global.ActiveProject.Drill.ID)
             Dim loadedDrill As DrillRig = _global.DrillProvider.GetItem(drillIdentification)
             If loadedDrill IsNot Nothing Then
-                activeDrill = loadedDrill
-                HolesParametersControl.Drill = activeDrill
+                _Drill = loadedDrill
+                HolesParametersControl.Drill = _Drill
             End If
         End If
 
@@ -278,31 +283,31 @@ Partial Public Class CreateRingSet5
         End If
 
         ' Reference Line
-        Dim cadLines = _global.ActiveProject.CADPaths.Where(Function(g As CADLinearPath) g.CADType = CADLinearPath.LineType.Polyline)
+        Dim cadLines = _global.ActiveProject.CADPaths.Where(Function(g As CADLinearPath) TypeOf g Is AegisPath)
 
-        ' Only polyline CAD paths count as guide lines. A stored reference, target or offset line
+        ' Only polyline CAD paths (AegisPath) count as guide lines. A stored reference, target or offset line
         ' that is not among them is cleared on the project itself, not only in this form. When the
         ' project has no polylines at all, the stored lines are left untouched.
         If cadLines IsNot Nothing AndAlso cadLines.Count() > 0 Then
             If cadLines.Contains(_global.ActiveProject.ReferenceLine) Then
-                activeReferenceLine = _global.ActiveProject.ReferenceLine
+                _referenceLine = _global.ActiveProject.ReferenceLine
             Else
                 _global.ActiveProject.ReferenceLine = Nothing
             End If
 
             ' target
             If cadLines.Contains(_global.ActiveProject.TargetLine) Then
-                activeTargetLine = _global.ActiveProject.TargetLine
+                _targetLine = _global.ActiveProject.TargetLine
             Else
                 _global.ActiveProject.TargetLine = Nothing
             End If
 
             ' Offset
             If cadLines.Contains(_global.ActiveProject.OffsetLine) Then
-                activeOffsetLine = _global.ActiveProject.OffsetLine
+                _offsetLine = _global.ActiveProject.OffsetLine
                 ' The offset flag is set only when the stored offset line is found among the
                 ' polylines. Otherwise the control keeps its previous flag.
-                HolesParametersControl.OffsetLineSpecified = (Not activeOffsetLine Is Nothing)
+                HolesParametersControl.OffsetLineSpecified = (Not _offsetLine Is Nothing)
             Else
                 _global.ActiveProject.OffsetLine = Nothing
             End If
@@ -310,10 +315,10 @@ Partial Public Class CreateRingSet5
 
         ' The line lists are filled only after the active lines are resolved, so they can show the
         ' resolved choices.
-        PopulateReferenceLineList()
-        PopulateTargetLineList()
-        PopulateOffsetLineList()
-        RefreshDrillControls()
+        InitializeReferenceLineCombobox()
+        InitializeTargetLineCombobox()
+        InitializeOffsetLineCombobox()
+        InitializeDrillRigComboBox()
 
         ' Scenario name
         newName = Scenario.DEFAULT_PREFIX
@@ -323,49 +328,49 @@ Partial Public Class CreateRingSet5
             newName = String.Format("", Scenario.DEFAULT_PREFIX, index.ToString())
         End While
 
-        PopulateScenarios()
+        resetScenarioComboBox()
 
         ' Stope outline mesh
         Dim stopeOutlines = ProjectExtensions.GetAllMeshesOfType(_global.ActiveProject, AegisMesh.MeshType.StopeOutline)
         ' The project's default outline is used only while it is still one of the project's stope
         ' outline meshes. Otherwise a mesh is picked automatically only when exactly one exists.
-        ' With zero or several, activeMesh keeps its previous value.
+        ' With zero or several, _stopeOutline keeps its previous value.
         If _global.ActiveProject.DefaultStopeOutline IsNot Nothing AndAlso stopeOutlines.Contains(_global.ActiveProject.DefaultStopeOutline) Then
-            activeMesh = _global.ActiveProject.DefaultStopeOutline
+            _stopeOutline = _global.ActiveProject.DefaultStopeOutline
         ElseIf stopeOutlines.Count() = 1 Then
-            activeMesh = stopeOutlines.ElementAtOrDefault(0)
+            _stopeOutline = stopeOutlines.ElementAtOrDefault(0)
         End If
 
-        PopulateMeshList()
+        InitializeStopeLimitComboBox()
 
-        If activeDrill IsNot Nothing Then
+        If _Drill IsNot Nothing Then
             ' All three angle inputs take the rig's rotation angular convention, so typed angles
             ' are read in the rig's convention. Without a drill they keep their existing
             ' convention.
-            RingSetParametersControl.DrillDirectionStartAngleTextBox.AngularConvention = activeDrill.RotationAngularConvention
-            RingSetParametersControl.DrillDirectionEndAngleTextBox.AngularConvention = activeDrill.RotationAngularConvention
-            RingSetParametersControl.DrillDirectionAngleTextbox.AngularConvention = activeDrill.RotationAngularConvention
+            RingSetParametersControl.DrillDirectionStartAngleTextBox.AngularConvention = _Drill.RotationAngularConvention
+            RingSetParametersControl.DrillDirectionEndAngleTextBox.AngularConvention = _Drill.RotationAngularConvention
+            RingSetParametersControl.DrillDirectionAngleTextbox.AngularConvention = _Drill.RotationAngularConvention
         End If
 
-        AddHandler RingSetParametersControl.DrillDirectionStartAngleTextBox.Validated, AddressOf DrillDirectionStartAngleTextBox_Validated
-        AddHandler RingSetParametersControl.DrillDirectionEndAngleTextBox.Validated, AddressOf DrillDirectionEndAngleTextBox_Validated
-        AddHandler RingSetParametersControl.DrillDirectionAngleTextbox.Validated, AddressOf DrillDirectionAngleTextbox_Validated
+        AddHandler RingSetParametersControl.DrillDirectionStartAngleTextBox.Validated, AddressOf ringSetParametersControl_DrillDirectionSelectedAngleSetting
+        AddHandler RingSetParametersControl.DrillDirectionEndAngleTextBox.Validated, AddressOf ringSetParametersControl_DrillDirectionSelectedEndAngleSetting
+        AddHandler RingSetParametersControl.DrillDirectionAngleTextbox.Validated, AddressOf ringSetParametersControl_DrillDirectionSelectedSingleAngleSetting
 
-        UpdateDrillDirectionControls()
+        frmCreateRingSet4_BeginRingSetDefinitionRequested(Me, EventArgs.Empty)
 
         ' These handlers attach to the parameter objects the controls hold now, which are the
         ' clones assigned above. Edits to them raise Parameters_PropertyChanged.
         AddHandler HolesParametersControl.DrillingParameters.PropertyChanged, AddressOf Parameters_PropertyChanged
-        AddHandler HolesParametersControl.DrillParameterLoaded, AddressOf HolesParametersControl_DrillParameterLoaded
+        AddHandler HolesParametersControl.DrillParameterLoaded, AddressOf HolesParametersControlDrillParameterLoaded
         AddHandler PrimersAndDetonatorsControl.PrimingParameters.PropertyChanged, AddressOf Parameters_PropertyChanged
         AddHandler ChargesParametersControl.LoadingParameters.PropertyChanged, AddressOf Parameters_PropertyChanged
         AddHandler AddRingParametersControl.StopeLayoutParameters.PropertyChanged, AddressOf Parameters_PropertyChanged
 
         ' The output grid is refreshed last, after the name, parameters, lines and mesh are all
         ' set.
-        UpdateOutputGrid()
+        ClearOutputText()
 
-        AddHandler Application.Idle, AddressOf Application_Idle
+        AddHandler Application.Idle, AddressOf AppIdle
     End Sub
 
 #End Region

@@ -175,11 +175,14 @@ Partial Public Class CreateRingSet5
             End If
         End If
 
-        UpdateReferenceLine()
-        UpdateOffsetLine()
+        InitializeReferenceLineCombobox()
+        InitializeOffsetLineCombobox()
 
-        UpdateTargetLine()
-        UpdateAlignment()
+        InitializeTargetLineCombobox()
+        InitializeDrillRigComboBox()
+        ' The reference line and rig found above go into the layout parameters; with both the
+        ' rings can be generated.
+        updateSectionParameters()
 
         'Initialize Scenario/Ring Set Parameters
         defaultName = Scenario.DEFAULT_PREFIX
@@ -192,7 +195,7 @@ Partial Public Class CreateRingSet5
         End While
         RingSetParametersControl.newScenarioNameTextbox.Text = defaultName
 
-        UpdateScenarioCombobox()
+        resetScenarioComboBox()
         ' The first scenario entry is selected only when the active scenario already has ring
         ' sets.
         If (_global.ActiveProject.ActiveScenario.RingSets.Count <> 0) Then RingSetParametersControl.scenarioCombobox.SelectedIndex = 0
@@ -208,9 +211,10 @@ Partial Public Class CreateRingSet5
         ElseIf _stopeOutlines.Count = 1 Then
             _stopeOutline = _stopeOutlines(0)
         End If
+        InitializeStopeLimitComboBox()
 
         'Initialize drill direction parameters
-        UpdateDrillDirection()
+        frmCreateRingSet4_BeginRingSetDefinitionRequested(Me, EventArgs.Empty)
 
 
         ' Without a resolved drill, the angle textboxes keep their existing angular convention.
@@ -220,12 +224,12 @@ Partial Public Class CreateRingSet5
             RingSetParametersControl.DrillDirectionAngleTextbox.AngularConvention = _Drill.RotationAngularConvention
         End If
 
-        AddHandler RingSetParametersControl.DrillDirectionStartAngleTextBox.Validated, AddressOf DrillDirectionStartAngleTextBox_Validated
-        AddHandler RingSetParametersControl.DrillDirectionEndAngleTextBox.Validated, AddressOf DrillDirectionEndAngleTextBox_Validated
-        AddHandler RingSetParametersControl.DrillDirectionAngleTextbox.Validated, AddressOf DrillDirectionAngleTextbox_Validated
+        AddHandler RingSetParametersControl.DrillDirectionStartAngleTextBox.Validated, AddressOf ringSetParametersControl_DrillDirectionSelectedAngleSetting
+        AddHandler RingSetParametersControl.DrillDirectionEndAngleTextBox.Validated, AddressOf ringSetParametersControl_DrillDirectionSelectedEndAngleSetting
+        AddHandler RingSetParametersControl.DrillDirectionAngleTextbox.Validated, AddressOf ringSetParametersControl_DrillDirectionSelectedSingleAngleSetting
 
         'Initialize Drill/Charge Parameters
-        UpdateCustomHoleType()
+        ChargesHoleRadiusPropertyChanged(Me, EventArgs.Empty)
 
         'add handlers
         AddHandler HolesParametersControl.DrillingParameters.PropertyChanged, AddressOf Parameters_PropertyChanged
@@ -309,6 +313,19 @@ Partial Public Class CreateRingSet5
         _updateRingSet = True
     End Sub
 
+    ''' <summary>
+    ''' The holes control loaded another set of drilling parameters: the regeneration handler
+    ''' follows the new set, the charges take its hole radius and the ring set is regenerated at
+    ''' the next idle.
+    ''' </summary>
+    Private Sub HolesParametersControlDrillParameterLoaded(sender As Object, e As EventArgs)
+        If HolesParametersControl.DrillingParameters Is Nothing Then Return
+        RemoveHandler HolesParametersControl.DrillingParameters.PropertyChanged, AddressOf Parameters_PropertyChanged
+        AddHandler HolesParametersControl.DrillingParameters.PropertyChanged, AddressOf Parameters_PropertyChanged
+        ChargesHoleRadiusPropertyChanged(sender, e)
+        _updateRingSet = True
+    End Sub
+
     Public Sub ForceRegenerateRings()
         ' This sets the flag that AppIdle checks, in addition to regenerating immediately.
         _updateRingSet = True
@@ -339,13 +356,15 @@ Partial Public Class CreateRingSet5
         If _cancellationTokenSource IsNot Nothing Then
             _cancellationTokenSource.Cancel()
         End If
-        If _backgroundThread IsNot Nothing Then
-            _backgroundThread.Join()
+        If lastGenThread IsNot Nothing Then
+            lastGenThread.Join()
         End If
 
-        ClearPreview()
+        removeRingSet()
 
         If genRings IsNot Nothing Then
+            ' genRings is only kept in append mode: the set restored is the one appended to.
+            _ringSet = _ringSet2
 
             'if old ring set not recreated, reestablish ringset information
             If _ringSet IsNot Nothing Then
@@ -388,8 +407,9 @@ Partial Public Class CreateRingSet5
                 _global.ActiveProject.ActiveScenario.ActiveRingSet = _goodringset
             End If
 
-            If (CurrentScenario IsNot Nothing) Then
-                _global.ActiveProject.Scenarios.Remove(CurrentScenario)
+            ' The scenario the window created for the New Scenario entry.
+            If (_activeScenario IsNot Nothing) Then
+                _global.ActiveProject.Scenarios.Remove(_activeScenario)
             End If
 
             For Each scnrio As Scenario In _global.ActiveProject.Scenarios
@@ -423,7 +443,7 @@ Partial Public Class CreateRingSet5
 
         If _updateRingSet Then
             _updateRingSet = False
-            UpdateChargeRadius()
+            ChargesHoleRadiusPropertyChanged(Me, EventArgs.Empty)
 
         End If
     End Sub

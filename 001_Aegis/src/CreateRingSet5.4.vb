@@ -7,11 +7,6 @@ Partial Public Class CreateRingSet5
     ''' OK only asks for confirmation when this and _ringsToAdjust are both set.
     ''' </summary>
     Private _potentialRingSet As RingSet
-    Private _selectedDrillRig As UUBase.Common.Core.DrillRig
-    Private _stopeLayoutOutline As AegisMesh
-    Private _currentReferenceLine As AegisPath
-    Private _currentTargetLine As AegisPath
-    Private _currentOffsetLine As AegisPath
     Private _activeScenario As Scenario
     Private _currentSelectedScenario As Scenario
     Private _prevScenario As Scenario
@@ -89,10 +84,10 @@ Partial Public Class CreateRingSet5
 
             ' Opening the info view also makes this rig the selected one, which OK then saves as
             ' the project's default drill.
-            Me._selectedDrillRig = drillRigListItemObjectDataItem.DrillRig
+            Me._Drill = drillRigListItemObjectDataItem.DrillRig
 
             Using f As New DBAdmin.Drill.DrillRigReadOnlyView(Me._global,
-                                                              Me._selectedDrillRig)
+                                                              Me._Drill)
                 f.EnableConventionForProperties = False
                 f.StartPosition = FormStartPosition.CenterParent
                 f.ShowDialog(Me)
@@ -125,7 +120,7 @@ Partial Public Class CreateRingSet5
 
         ' The stope outline and lines go to the active project, while the parameter sets below
         ' become defaults for the default project.
-        Me._global.ActiveProject.DefaultStopeOutline = Me._stopeLayoutOutline
+        Me._global.ActiveProject.DefaultStopeOutline = Me._stopeOutline
 
         Me._global.DefaultProject.StopeLayoutParameters = Me.AddRingParametersControl.StopeLayoutParameters.Clone()
         Me._global.DefaultProject.DrillingParameters = Me.HolesParametersControl.DrillingParameters.Clone()
@@ -133,20 +128,20 @@ Partial Public Class CreateRingSet5
         Me._global.DefaultProject.PrimingParameters = Me.PrimersAndDetonatorsControl.PrimingParameters.Clone()
 
         ' With no rig selected, the project's default drill stays as it was.
-        If Me._selectedDrillRig IsNot Nothing Then
-            Me._global.DefaultProject.Drill = Me._selectedDrillRig.Clone()
+        If Me._Drill IsNot Nothing Then
+            Me._global.DefaultProject.Drill = Me._Drill.Clone()
         End If
 
         ' TypeOf is False for Nothing, so a line the user cleared never overwrites the project's
         ' existing reference, target or offset line.
-        If TypeOf (Me._currentReferenceLine) Is AegisPath Then
-            Me._global.ActiveProject.ReferenceLine = Me._currentReferenceLine
+        If TypeOf (Me._referenceLine) Is AegisPath Then
+            Me._global.ActiveProject.ReferenceLine = Me._referenceLine
         End If
-        If TypeOf (Me._currentTargetLine) Is AegisPath Then
-            Me._global.ActiveProject.TargetLine = Me._currentTargetLine
+        If TypeOf (Me._targetLine) Is AegisPath Then
+            Me._global.ActiveProject.TargetLine = Me._targetLine
         End If
-        If TypeOf (Me._currentOffsetLine) Is AegisPath Then
-            Me._global.ActiveProject.OffsetLine = Me._currentOffsetLine
+        If TypeOf (Me._offsetLine) Is AegisPath Then
+            Me._global.ActiveProject.OffsetLine = Me._offsetLine
         End If
 
         direction = CType(Me.RingSetParametersControl.drillDirectionCombobox.SelectedEnumValue, Aegis.Views.Controls.RingSetParametersControl.DrillDirection)
@@ -183,21 +178,21 @@ Partial Public Class CreateRingSet5
                 Me._global.ActiveProject.CustomDrillDirectionAngle =
                 New UUBase.Common.Core.CustomDrillDirectionAngleValues With
                 {
-                   .StartAngle = Me.DrillDirectionStartAngle(),
+                   .StartAngle = Me._DrillDirection_StartAngle,
                    .UseEndAngle = targetLineFlag,
-                   .EndAngle = Me.DrillDirectionEndAngle()
+                   .EndAngle = Me._DrillDirection_EndAngle
                 }
             End If
         End If
 
         ' Handlers are detached before the rename below, so setting ID does not reach
-        ' RingSet_PropertyChanged.
+        ' _ringSet_PropertyChanged.
         If _currentRingSet IsNot Nothing Then
-            RemoveHandler _currentRingSet.PropertyChanged, AddressOf RingSet_PropertyChanged
+            RemoveHandler _currentRingSet.PropertyChanged, AddressOf _ringSet_PropertyChanged
 
         End If
         If _potentialRingSet IsNot Nothing Then
-            RemoveHandler _potentialRingSet.PropertyChanged, AddressOf RingSet_PropertyChanged
+            RemoveHandler _potentialRingSet.PropertyChanged, AddressOf _ringSet_PropertyChanged
         End If
 
         If _potentialRingSet IsNot Nothing Then
@@ -313,7 +308,7 @@ Partial Public Class CreateRingSet5
 
     Private Sub stopeLimitCombobox_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        Me._stopeLayoutOutline = CType(CType(Me.RingSetParametersControl.stopeLimitCombobox.SelectedItem, DevComponents.DotNetBar.LabelItem).Tag, AegisMesh)
+        Me._stopeOutline = CType(CType(Me.RingSetParametersControl.stopeLimitCombobox.SelectedItem, DevComponents.DotNetBar.LabelItem).Tag, AegisMesh)
         Me.regenerateRingSet()
 
     End Sub
@@ -324,12 +319,12 @@ Partial Public Class CreateRingSet5
 
         ' An item with no path in its Tag is ignored, and the previous reference line is kept.
         If selectedPath IsNot Nothing Then
-            Me._currentReferenceLine = selectedPath
+            Me._referenceLine = selectedPath
 
             ' The reference and target lines may not be the same path, so choosing the target line
             ' as reference clears the target.
-            If Me._currentReferenceLine Is Me._currentTargetLine Then
-                Me._currentTargetLine = Nothing
+            If Me._referenceLine Is Me._targetLine Then
+                Me._targetLine = Nothing
             End If
 
             Me.WriteDrillDirectionAngleValues()
@@ -337,6 +332,7 @@ Partial Public Class CreateRingSet5
             Me.EnableDrillDirectionText()
             Me._parameterChanged = True
 
+            Me.updateSectionParameters()
             Me.regenerateRingSet()
         End If
 
@@ -348,9 +344,9 @@ Partial Public Class CreateRingSet5
         ' combobox even when the Tag is Nothing.
         Me.UpdateOffsetLineOffsetType()
 
-        Me._currentOffsetLine = CType(CType(Me.RingSetParametersControl.offsetLineCombobox.SelectedItem, DevComponents.DotNetBar.LabelItem).Tag, AegisPath)
+        Me._offsetLine = CType(CType(Me.RingSetParametersControl.offsetLineCombobox.SelectedItem, DevComponents.DotNetBar.LabelItem).Tag, AegisPath)
         ' Counts as specified only when the selected item carries a path in its Tag.
-        Me.HolesParametersControl.OffsetLineSpecified = Me._currentOffsetLine IsNot Nothing
+        Me.HolesParametersControl.OffsetLineSpecified = Me._offsetLine IsNot Nothing
 
         Me.UpdateGroupBoxes()
         Me.WriteDrillDirectionAngleValues()
@@ -377,16 +373,16 @@ Partial Public Class CreateRingSet5
 
         ' The preview is only rebuilt when a different, non-null path is chosen. Clearing the
         ' target does not rebuild it here.
-        If Me._currentTargetLine IsNot selectedPath AndAlso selectedPath IsNot Nothing Then
+        If Me._targetLine IsNot selectedPath AndAlso selectedPath IsNot Nothing Then
             Me._parameterChanged = True
             Me.regenerateRingSet()
         End If
 
-        Me._currentTargetLine = selectedPath
+        Me._targetLine = selectedPath
 
         ' Choosing a target line forces the TargetLine drill direction. Clearing it resets the
         ' direction to DownHoles, even if a custom angle was chosen before.
-        If Me._currentTargetLine IsNot Nothing Then
+        If Me._targetLine IsNot Nothing Then
             Me.RingSetParametersControl.drillDirectionCombobox.SelectedEnumValue = Aegis.Views.Controls.RingSetParametersControl.DrillDirection.TargetLine
         Else
             Me.RingSetParametersControl.drillDirectionCombobox.SelectedEnumValue = Aegis.Views.Controls.RingSetParametersControl.DrillDirection.DownHoles
@@ -406,19 +402,20 @@ Partial Public Class CreateRingSet5
             ' The holes control is given the rig even when it is Nothing. Angle conventions and
             ' the database button are only updated for an actual rig.
             Me.HolesParametersControl.Drill = drillRigListItemObjectDataItem.DrillRig
-            Me._selectedDrillRig = drillRigListItemObjectDataItem.DrillRig
+            Me._Drill = drillRigListItemObjectDataItem.DrillRig
 
-            If Me._selectedDrillRig IsNot Nothing Then
+            If Me._Drill IsNot Nothing Then
                 ' All three angle text boxes use the rig's rotation convention, so start, end and
                 ' single angles are read the same way.
-                Me.RingSetParametersControl.DrillDirectionStartAngleTextBox.AngularConvention = CType(Me._selectedDrillRig.RotationAngularConvention, UUBase.Common.Math.IAngleConverter)
-                Me.RingSetParametersControl.DrillDirectionEndAngleTextBox.AngularConvention = CType(Me._selectedDrillRig.RotationAngularConvention, UUBase.Common.Math.IAngleConverter)
-                Me.RingSetParametersControl.DrillDirectionAngleTextbox.AngularConvention = CType(Me._selectedDrillRig.RotationAngularConvention, UUBase.Common.Math.IAngleConverter)
+                Me.RingSetParametersControl.DrillDirectionStartAngleTextBox.AngularConvention = CType(Me._Drill.RotationAngularConvention, UUBase.Common.Math.IAngleConverter)
+                Me.RingSetParametersControl.DrillDirectionEndAngleTextBox.AngularConvention = CType(Me._Drill.RotationAngularConvention, UUBase.Common.Math.IAngleConverter)
+                Me.RingSetParametersControl.DrillDirectionAngleTextbox.AngularConvention = CType(Me._Drill.RotationAngularConvention, UUBase.Common.Math.IAngleConverter)
                 Me.UpdateParameterControlsEnabled()
                 Me.RingSetParametersControl.openDrillRigDatabaseButton.Visible = True
             End If
 
             Me.EnableDrillDirectionText()
+            Me.updateSectionParameters()
             Me.regenerateRingSet()
 
         End If
@@ -430,26 +427,26 @@ Partial Public Class CreateRingSet5
         ' When rings are placed from existing rings, the hole, charge and primer panels also need
         ' at least one ring generated in copyRingPlaneTree. The placement panel only needs a rig.
         If CType(Me.AddRingParametersControl.placementTypeCombobox.SelectedEnumValue, Aegis.Views.Controls.AddRingParametersControl.PlacementType) = Aegis.Views.Controls.AddRingParametersControl.PlacementType.ExistingRings Then
-            Me.AddRingParametersControl.Enabled = Me._selectedDrillRig IsNot Nothing
-            Me.HolesParametersControl.Enabled = Me._selectedDrillRig IsNot Nothing AndAlso Me.AddRingParametersControl.copyRingPlaneTree.GeneratedRings.Count > 0
-            Me.ChargesParametersControl.Enabled = Me._selectedDrillRig IsNot Nothing AndAlso Me.AddRingParametersControl.copyRingPlaneTree.GeneratedRings.Count > 0
-            Me.PrimersAndDetonatorsControl.Enabled = Me._selectedDrillRig IsNot Nothing AndAlso Me.AddRingParametersControl.copyRingPlaneTree.GeneratedRings.Count > 0
+            Me.AddRingParametersControl.Enabled = Me._Drill IsNot Nothing
+            Me.HolesParametersControl.Enabled = Me._Drill IsNot Nothing AndAlso Me.AddRingParametersControl.copyRingPlaneTree.GeneratedRings.Count > 0
+            Me.ChargesParametersControl.Enabled = Me._Drill IsNot Nothing AndAlso Me.AddRingParametersControl.copyRingPlaneTree.GeneratedRings.Count > 0
+            Me.PrimersAndDetonatorsControl.Enabled = Me._Drill IsNot Nothing AndAlso Me.AddRingParametersControl.copyRingPlaneTree.GeneratedRings.Count > 0
             Exit Sub
         End If
 
-        Me.AddRingParametersControl.Enabled = Me._selectedDrillRig IsNot Nothing
-        Me.HolesParametersControl.Enabled = Me._selectedDrillRig IsNot Nothing
-        Me.ChargesParametersControl.Enabled = Me._selectedDrillRig IsNot Nothing
-        Me.PrimersAndDetonatorsControl.Enabled = Me._selectedDrillRig IsNot Nothing
+        Me.AddRingParametersControl.Enabled = Me._Drill IsNot Nothing
+        Me.HolesParametersControl.Enabled = Me._Drill IsNot Nothing
+        Me.ChargesParametersControl.Enabled = Me._Drill IsNot Nothing
+        Me.PrimersAndDetonatorsControl.Enabled = Me._Drill IsNot Nothing
 
     End Sub
 
     Private Sub ReadCurrentRotationAngleConventionButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CurrentRotationConventionButton.Click
 
-        If Me._selectedDrillRig IsNot Nothing Then
+        If Me._Drill IsNot Nothing Then
             ' A rig without a rotation convention opens no options dialog.
-            If Me._selectedDrillRig.RotationAngularConvention IsNot Nothing Then
-                Me.OpenAngleConventionOptions(Me._selectedDrillRig.RotationAngularConvention.Clone(),
+            If Me._Drill.RotationAngularConvention IsNot Nothing Then
+                Me.OpenAngleConventionOptions(Me._Drill.RotationAngularConvention.Clone(),
                                                DBAdmin.Helper.AngularConvention.ConventionNotation.Rotation)
             End If
         End If
@@ -458,14 +455,106 @@ Partial Public Class CreateRingSet5
 
     Private Sub ReadCurrentDumpAngleConventionButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CurrentDumpConventionButton.Click
 
-        If Me._selectedDrillRig IsNot Nothing Then
+        If Me._Drill IsNot Nothing Then
             ' A rig without a dump convention opens no options dialog.
-            If Me._selectedDrillRig.DumpAngularConvention IsNot Nothing Then
-                Me.OpenAngleConventionOptions(Me._selectedDrillRig.DumpAngularConvention.Clone(),
+            If Me._Drill.DumpAngularConvention IsNot Nothing Then
+                Me.OpenAngleConventionOptions(Me._Drill.DumpAngularConvention.Clone(),
                                               DBAdmin.Helper.AngularConvention.ConventionNotation.Dump)
             End If
         End If
 
+    End Sub
+
+    ''' <summary>The rig's rotation or dump angle convention shown in the convention window.</summary>
+    Private Sub OpenAngleConventionOptions(ByVal convention As UUBase.Common.Classes.AngularConverter,
+                                           ByVal notation As DBAdmin.Helper.AngularConvention.ConventionNotation)
+        Using frm As New DBAdmin.Helper.AngularConvention(_global, convention, notation)
+            frm.StartPosition = FormStartPosition.CenterParent
+            frm.ShowDialog(Me)
+        End Using
+    End Sub
+
+    ''' <summary>The drill direction angles are shown in the start, end and single angle boxes.</summary>
+    Private Sub WriteDrillDirectionAngleValues()
+        Me.RingSetParametersControl.DrillDirectionStartAngleTextBox.Value = Me._DrillDirection_StartAngle
+        Me.RingSetParametersControl.DrillDirectionEndAngleTextBox.Value = Me._DrillDirection_EndAngle
+        Me.RingSetParametersControl.DrillDirectionAngleTextbox.Value = Me._DrillDirection_StartAngle
+    End Sub
+
+    ''' <summary>
+    ''' The angles follow the drill direction chosen: down holes point at π, up holes at 0. A custom
+    ''' direction keeps the angles typed, a target line needs none.
+    ''' </summary>
+    Private Sub UpdateDrillDirectionParameters()
+        Select Case CType(Me.RingSetParametersControl.drillDirectionCombobox.SelectedEnumValue, Aegis.Views.Controls.RingSetParametersControl.DrillDirection)
+            Case Aegis.Views.Controls.RingSetParametersControl.DrillDirection.DownHoles
+                Me._DrillDirection_StartAngle = System.Math.PI
+                Me._DrillDirection_EndAngle = System.Math.PI
+            Case Aegis.Views.Controls.RingSetParametersControl.DrillDirection.UpHoles
+                Me._DrillDirection_StartAngle = 0
+                Me._DrillDirection_EndAngle = 0
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' The angle boxes read angles in the rig's rotation convention, measured at the reference
+    ''' line's ends, so they take input only once a rig and a reference line are chosen.
+    ''' </summary>
+    Private Sub EnableDrillDirectionText()
+        Dim enabled As Boolean = Me._Drill IsNot Nothing AndAlso Me._referenceLine IsNot Nothing
+        Me.RingSetParametersControl.DrillDirectionStartAngleTextBox.Enabled = enabled
+        Me.RingSetParametersControl.DrillDirectionEndAngleTextBox.Enabled = enabled
+        Me.RingSetParametersControl.DrillDirectionAngleTextbox.Enabled = enabled
+    End Sub
+
+    ''' <summary>Only the panel the chosen drill direction needs is shown: target line, one angle, or start and end angles.</summary>
+    Private Sub UpdateGroupBoxes()
+        Dim direction = CType(Me.RingSetParametersControl.drillDirectionCombobox.SelectedEnumValue, Aegis.Views.Controls.RingSetParametersControl.DrillDirection)
+        Me.RingSetParametersControl.targetLinePanel.Visible = direction = Aegis.Views.Controls.RingSetParametersControl.DrillDirection.TargetLine
+        Me.RingSetParametersControl.anglePanel.Visible = direction = Aegis.Views.Controls.RingSetParametersControl.DrillDirection.CustomAngle
+        Me.RingSetParametersControl.startEndAnglePanel.Visible = direction = Aegis.Views.Controls.RingSetParametersControl.DrillDirection.CustomStartEndAngle
+    End Sub
+
+    ''' <summary>
+    ''' OK keeps the generated ring set: a new set takes the name typed, and it stays in the chosen
+    ''' scenario (_currentSelectedScenario) as its active ring set. The window then lets go of it, so
+    ''' closing neither takes it out again nor restores the appended set's old rings. A new scenario
+    ''' takes the name typed for it.
+    ''' </summary>
+    Private Sub ApplyRingSetChanges()
+        Dim generated As RingSet = Me._ringSet
+        If generated Is Nothing OrElse Me._currentSelectedScenario Is Nothing Then Exit Sub
+
+        RemoveHandler generated.PropertyChanged, AddressOf _ringSet_PropertyChanged
+        If Me._SaveToRingSet Is Nothing Then
+            generated.ID = Me.RingSetParametersControl.ringSetNameTextbox.Text
+
+            Dim selectedItem = TryCast(Me.RingSetParametersControl.scenarioCombobox.SelectedItem, DevComponents.DotNetBar.LabelItem)
+            If selectedItem IsNot Nothing AndAlso selectedItem.Tag Is Nothing AndAlso selectedItem.Text = My.Resources.UI_Strings.str_New_Scenario Then
+                Me._currentSelectedScenario.ID = Me.RingSetParametersControl.newScenarioNameTextbox.Text
+            End If
+        End If
+
+        SyncLock Me._global
+            If Not Me._currentSelectedScenario.RingSets.Contains(generated) Then
+                Me._currentSelectedScenario.RingSets.Add(generated)
+            End If
+            Me._currentSelectedScenario.ActiveRingSet = generated
+        End SyncLock
+
+        Me._ringSet = Nothing
+        Me.genRings = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Before a scenario choice is applied: the ring set it moves is the one the window generated,
+    ''' and the scenario it leaves is, the first time, the one active when the list was filled.
+    ''' </summary>
+    Private Sub UpdateFromScenarioCombobox()
+        Me._currentRingSet = Me._ringSet
+        If Me._prevScenario Is Nothing Then
+            Me._prevScenario = Me._scenario
+        End If
     End Sub
 
 End Class

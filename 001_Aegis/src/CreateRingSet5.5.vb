@@ -16,11 +16,6 @@ Partial Public Class CreateRingSet5
     Private ringSetBuffer As RingSet
     Private currentRingSet As RingSet
     Private currentRingIndex As Integer
-    Private currentDrillRig As DrillRig
-    Private stopeLimit As AegisMesh
-    Private referenceLine As AegisPath
-    Private targetLine As AegisPath
-    Private offsetLine As AegisPath
     Private initializing As Boolean
 
 
@@ -45,26 +40,26 @@ Partial Public Class CreateRingSet5
             Case DrillDirection.DownHoles
                 ' Start and end are set to the same angle, so the range collapses to one
                 ' direction: π radians for down holes and 0 for up holes.
-                SetDrillDirectionStartAngle(System.Math.PI)
-                SetDrillDirectionEndAngle(System.Math.PI)
+                _DrillDirection_StartAngle = System.Math.PI
+                _DrillDirection_EndAngle = System.Math.PI
             Case DrillDirection.UpHoles
-                SetDrillDirectionStartAngle(0)
-                SetDrillDirectionEndAngle(0)
+                _DrillDirection_StartAngle = 0
+                _DrillDirection_EndAngle = 0
             Case DrillDirection.TargetLine
                 RingSetParametersControl.targetLinePanel.Visible = True
         End Select
 
-        ' Every recompute path in this region raises this flag immediately before ProcessRingSet;
+        ' Every recompute path in this region raises this flag immediately before regenerateRingSet;
         ' keep that order when adding new triggers.
         initializing = True
-        ProcessRingSet()
+        regenerateRingSet()
 
     End Sub
 
     Private Sub CreateRingSet4_BeginRingSetDefinitionRequested(sender As Object, e As EventArgs)
 
         initializing = True
-        ProcessRingSet()
+        regenerateRingSet()
 
     End Sub
     Private Sub frmCreateRingSet4_DefaultView1ButtonPressed(sender As Object, e As EventArgs) Handles DefaultView1Button.Click
@@ -76,7 +71,7 @@ Partial Public Class CreateRingSet5
         End If
 
     End Sub
-    Private Sub frmCreateRingSet4_DefaultView2ButtonPressed(sender As Object, e As EventArgs)
+    Private Sub frmCreateRingSet4_DefaultView2ButtonPressed(sender As Object, e As EventArgs) Handles DefaultView2Button.Click
 
         If TypeOf Owner Is Main Then
             CType(Owner, Main).DisplayPresetConfiguration(Main.DisplayConfigurations.View2)
@@ -111,7 +106,7 @@ Partial Public Class CreateRingSet5
         Using bMode As New BurdenMode(_global)
             If bMode.ShowDialog(Me) = DialogResult.OK Then
                 initializing = True
-                ProcessRingSet()
+                regenerateRingSet()
             End If
         End Using
 
@@ -148,20 +143,17 @@ Partial Public Class CreateRingSet5
     End Sub
     Private Sub ringSetParametersControl_DrillDirectionSelectedAngleSetting(sender As Object, e As EventArgs)
 
-        SetDrillDirectionStartAngle(RingSetParametersControl.DrillDirectionStartAngleTextBox.Value)
-
+        _DrillDirection_StartAngle = RingSetParametersControl.DrillDirectionStartAngleTextBox.Value
     End Sub
     Private Sub ringSetParametersControl_DrillDirectionSelectedEndAngleSetting(sender As Object, e As EventArgs)
 
-        SetDrillDirectionEndAngle(RingSetParametersControl.DrillDirectionEndAngleTextBox.Value)
-
+        _DrillDirection_EndAngle = RingSetParametersControl.DrillDirectionEndAngleTextBox.Value
     End Sub
     Private Sub ringSetParametersControl_DrillDirectionSelectedSingleAngleSetting(sender As Object, e As EventArgs)
 
         ' A single angle is written to both start and end, as the up and down presets do.
-        SetDrillDirectionStartAngle(RingSetParametersControl.DrillDirectionAngleTextbox.Value)
-        SetDrillDirectionEndAngle(RingSetParametersControl.DrillDirectionAngleTextbox.Value)
-
+        _DrillDirection_StartAngle = RingSetParametersControl.DrillDirectionAngleTextbox.Value
+        _DrillDirection_EndAngle = RingSetParametersControl.DrillDirectionAngleTextbox.Value
     End Sub
     Private Sub holesDrillingParametersControl_DrillingParametersChanged(sender As Object, e As EventArgs)
 
@@ -172,7 +164,7 @@ Partial Public Class CreateRingSet5
             ChargesParametersControl.HoleRadius = HolesParametersControl.DrillingParameters.HoleRadius
         End If
         initializing = True
-        ProcessRingSet()
+        regenerateRingSet()
 
     End Sub
     Private Sub ChargesHoleRadiusPropertyChanged(sender As Object, e As EventArgs)
@@ -205,7 +197,7 @@ Partial Public Class CreateRingSet5
         Dim noSelectionItem As LabelItem
 
         'Prevent events reacting to the combobox from firing
-        RemoveHandler RingSetParametersControl.stopeLimitCombobox.SelectedIndexChanged, AddressOf stopeLimitCombobox_SelectedIndexChanged
+        RemoveHandler RingSetParametersControl.stopeLimitCombobox.SelectedIndexChanged, AddressOf stopeLimitCombobox_SelectionChanged
 
         'Clear the combo box
         RingSetParametersControl.stopeLimitCombobox.Items.Clear()
@@ -218,7 +210,7 @@ Partial Public Class CreateRingSet5
             RingSetParametersControl.stopeLimitCombobox.Items.Add(meshID)
             ' Matching is by reference, so the previous selection is restored only if the project
             ' returns the same mesh instance.
-            If stopeLimit Is mesh Then
+            If _stopeOutline Is mesh Then
                 RingSetParametersControl.stopeLimitCombobox.SelectedItem = meshID
             End If
         Next
@@ -231,7 +223,7 @@ Partial Public Class CreateRingSet5
         If RingSetParametersControl.stopeLimitCombobox.SelectedItem Is Nothing Then RingSetParametersControl.stopeLimitCombobox.SelectedItem = noSelectionItem
 
         'Restore combobox selection change handling
-        AddHandler RingSetParametersControl.stopeLimitCombobox.SelectedIndexChanged, AddressOf stopeLimitCombobox_SelectedIndexChanged
+        AddHandler RingSetParametersControl.stopeLimitCombobox.SelectedIndexChanged, AddressOf stopeLimitCombobox_SelectionChanged
 
     End Sub
     ''' <summary>
@@ -243,7 +235,7 @@ Partial Public Class CreateRingSet5
         Dim meshID As LabelItem
 
         'Prevent events reacting to the combobox from firing
-        RemoveHandler RingSetParametersControl.referenceLineCombobox.SelectedIndexChanged, AddressOf referenceLineCombobox_SelectedIndexChanged
+        RemoveHandler RingSetParametersControl.referenceLineCombobox.SelectedIndexChanged, AddressOf referenceLineCombobox_SelectionChanged
 
         'Clear the combo box
         RingSetParametersControl.referenceLineCombobox.Items.Clear()
@@ -255,18 +247,18 @@ Partial Public Class CreateRingSet5
             ' Paths already used as the offset or target line are left out, so one path cannot
             ' fill two roles. Unlike the other lists, this one has no "(None)" entry and can stay
             ' unselected.
-            If path IsNot offsetLine AndAlso path IsNot targetLine Then
+            If path IsNot _offsetLine AndAlso path IsNot _targetLine Then
                 meshID = New LabelItem With {.Text = path.Id}
                 meshID.Tag = path
                 RingSetParametersControl.referenceLineCombobox.Items.Add(meshID)
-                If Equals(referenceLine, path) Then
+                If Equals(_referenceLine, path) Then
                     RingSetParametersControl.referenceLineCombobox.SelectedItem = meshID
                 End If
             End If
         Next
 
         'Restore combobox selection change handling
-        AddHandler RingSetParametersControl.referenceLineCombobox.SelectedIndexChanged, AddressOf referenceLineCombobox_SelectedIndexChanged
+        AddHandler RingSetParametersControl.referenceLineCombobox.SelectedIndexChanged, AddressOf referenceLineCombobox_SelectionChanged
 
     End Sub
     ''' <summary>
@@ -280,7 +272,7 @@ Partial Public Class CreateRingSet5
         Dim ojectPaths = (From path In _global.ActiveProject.CADPaths Where TypeOf path Is AegisPath)
 
         'Prevent events reacting to the combobox from firing
-        RemoveHandler RingSetParametersControl.offsetLineCombobox.SelectedIndexChanged, AddressOf offsetLineCombobox_SelectedIndexChanged
+        RemoveHandler RingSetParametersControl.offsetLineCombobox.SelectedIndexChanged, AddressOf offsetLineCombobox_SelectionChanged
 
         'Clear the combo box
         RingSetParametersControl.offsetLineCombobox.Items.Clear()
@@ -289,19 +281,19 @@ Partial Public Class CreateRingSet5
         For Each projectPath As AegisPath In ojectPaths
             ' Paths the project already holds as reference lines are excluded as well as the
             ' current reference and target lines.
-            If Not _global.ActiveProject.ContainsReferenceLine(projectPath) AndAlso projectPath IsNot referenceLine AndAlso
-                projectPath IsNot targetLine Then
+            If Not _global.ActiveProject.ContainsReferenceLine(projectPath) AndAlso projectPath IsNot _referenceLine AndAlso
+                projectPath IsNot _targetLine Then
                 offsetLineLabelItem = New LabelItem With {.Text = projectPath.Id}
                 offsetLineLabelItem.Tag = projectPath
                 RingSetParametersControl.offsetLineCombobox.Items.Add(offsetLineLabelItem)
-                If offsetLine Is projectPath Then
+                If _offsetLine Is projectPath Then
                     RingSetParametersControl.offsetLineCombobox.SelectedItem = offsetLineLabelItem
                 End If
             End If
         Next
 
         'Set the corresponding paths in the offset path combobox
-        UpdateOffsetPathTextboxes()
+        UpdateOffsetLineOffsetType()
 
         'Add option for no selection
         noSelectionItem = New LabelItem With {.Text = My.Resources.UI_Strings.str_None_between_parenthesis}
@@ -309,7 +301,7 @@ Partial Public Class CreateRingSet5
         If RingSetParametersControl.offsetLineCombobox.SelectedItem Is Nothing Then RingSetParametersControl.offsetLineCombobox.SelectedItem = noSelectionItem
 
         'Restore combobox selection change handling
-        AddHandler RingSetParametersControl.offsetLineCombobox.SelectedIndexChanged, AddressOf offsetLineCombobox_SelectedIndexChanged
+        AddHandler RingSetParametersControl.offsetLineCombobox.SelectedIndexChanged, AddressOf offsetLineCombobox_SelectionChanged
 
     End Sub
     ''' <summary>
@@ -325,7 +317,7 @@ Partial Public Class CreateRingSet5
         Dim projectPaths = From path As CADLinearPath In _global.ActiveProject.CADPaths Where TypeOf path Is AegisPath
 
         'Prevent events reacting to the combobox from firing
-        RemoveHandler RingSetParametersControl.targetLineCombobox.SelectedIndexChanged, AddressOf targetLineCombobox_SelectedIndexChanged
+        RemoveHandler RingSetParametersControl.targetLineCombobox.SelectedIndexChanged, AddressOf targetLineCombobox_SelectionChanged
 
         'Clear the combo box
         RingSetParametersControl.targetLineCombobox.Items.Clear()
@@ -334,12 +326,12 @@ Partial Public Class CreateRingSet5
         For Each projectPath As AegisPath In projectPaths
             ' The same exclusions apply as in the offset list, with the offset line in place of
             ' the target line.
-            If Not _global.ActiveProject.ContainsReferenceLine(projectPath) AndAlso (projectPath IsNot referenceLine AndAlso
-                projectPath IsNot offsetLine) Then
+            If Not _global.ActiveProject.ContainsReferenceLine(projectPath) AndAlso (projectPath IsNot _referenceLine AndAlso
+                projectPath IsNot _offsetLine) Then
                 targetLineLabelItem = New LabelItem With {.Text = projectPath.Id}
                 targetLineLabelItem.Tag = projectPath
                 RingSetParametersControl.targetLineCombobox.Items.Add(targetLineLabelItem)
-                If projectPath Is targetLine Then
+                If projectPath Is _targetLine Then
                     RingSetParametersControl.targetLineCombobox.SelectedItem = targetLineLabelItem
                 End If
             End If
@@ -351,7 +343,7 @@ Partial Public Class CreateRingSet5
         If RingSetParametersControl.targetLineCombobox.SelectedItem Is Nothing Then RingSetParametersControl.targetLineCombobox.SelectedItem = noSelectionItem
 
         'Restore combobox selection change handling
-        AddHandler RingSetParametersControl.targetLineCombobox.SelectedIndexChanged, AddressOf targetLineCombobox_SelectedIndexChanged
+        AddHandler RingSetParametersControl.targetLineCombobox.SelectedIndexChanged, AddressOf targetLineCombobox_SelectionChanged
 
     End Sub
     ''' <summary>
@@ -363,21 +355,21 @@ Partial Public Class CreateRingSet5
         Dim initialized As Boolean
 
         'Remove initialization event
-        RemoveHandler RingSetParametersControl.DrillRigCombobox.SelectedIndexChanged, AddressOf comboBoxDrillRig_SelectedIndexChanged
+        RemoveHandler RingSetParametersControl.DrillRigCombobox.SelectedIndexChanged, AddressOf DrillRigCombobox_SelectionChanged
         ' The drill list is loaded only once, when a provider exists and the list is still empty.
-        ' DirectCast throws if the provider is not a BasicRepository(Of DrillRig).
+        ' DirectCast throws if the provider is not a PersistableRepository(Of DrillRig).
         If _global.DrillProvider IsNot Nothing AndAlso RingSetParametersControl.DrillRigCombobox.Drills.Count = 0 Then
-            RingSetParametersControl.DrillRigCombobox.Initialize(DirectCast(_global.DrillProvider, BasicRepository(Of DrillRig)).Items, DisplayBaseUnits, False)
+            RingSetParametersControl.DrillRigCombobox.Initialize(DirectCast(_global.DrillProvider, PersistableRepository(Of DrillRig)).Items, DisplayBaseUnits, False)
         End If
 
         initialized = False
 
         'Use the current ring's drill rig
-        If currentDrillRig IsNot Nothing AndAlso RingSetParametersControl.DrillRigCombobox.Drills.Where(Function(d) d.Equals(currentDrillRig) = True).Count > 0 Then
+        If _Drill IsNot Nothing AndAlso RingSetParametersControl.DrillRigCombobox.Drills.Where(Function(d) d.Equals(_Drill) = True).Count > 0 Then
             ' The pre-check uses Equals, but the selected item is found by UniqueID, and Nothing
             ' entries are skipped.
             For Each drill As UUBase.Common.Core.DrillRig In RingSetParametersControl.DrillRigCombobox.Drills
-                If drill IsNot Nothing AndAlso drill.UniqueID = currentDrillRig.UniqueID Then
+                If drill IsNot Nothing AndAlso drill.UniqueID = _Drill.UniqueID Then
                     'Match found, exit
                     RingSetParametersControl.DrillRigCombobox.SelectedIndex = RingSetParametersControl.DrillRigCombobox.Drills.IndexOf(drill)
                     initialized = True
@@ -394,7 +386,7 @@ Partial Public Class CreateRingSet5
         End If
 
         'Add initialization event
-        AddHandler RingSetParametersControl.DrillRigCombobox.SelectedIndexChanged, AddressOf comboBoxDrillRig_SelectedIndexChanged
+        AddHandler RingSetParametersControl.DrillRigCombobox.SelectedIndexChanged, AddressOf DrillRigCombobox_SelectionChanged
 
     End Sub
 

@@ -17,12 +17,6 @@ Partial Public Class CreateRingSet5
     Private _ringSet2 As RingSet
     Private _isValidStartRing As Boolean
     Private _rings As List(Of RingEntity)
-    Private _globalDrill As DrillRig
-    Private _outline As AegisMesh
-    Private _referencePath As AegisPath
-    Private _targetPath As AegisPath
-    Private _offsetPath As AegisPath
-    Private _thread As Thread
     Private _isValidReferenceLine As Boolean
     Private _scenario As Scenario
     Private _generatedRings As List(Of RingEntity)
@@ -31,7 +25,6 @@ Partial Public Class CreateRingSet5
     Private _vRuleRingNamingConvention_ThreadLock As Object
     Private _useForegroundThreadRingGeneration As Boolean
     Private _ringSet_AutoSelectRingsToGenerate As RingSet
-    Private _generatedRings_AutoSelectRingsToGenerate As List(Of RingEntity)
     Private _copyFromExistingRings As Boolean
 
 #End Region
@@ -39,6 +32,8 @@ Partial Public Class CreateRingSet5
 #Region "Methods"
 
     Private Sub resetScenarioComboBox()
+        'Prevent events reacting to the combobox from firing
+        RemoveHandler Me.RingSetParametersControl.scenarioCombobox.SelectedIndexChanged, AddressOf ringSetCombobox_SelectionChanged
         Me.RingSetParametersControl.scenarioCombobox.Items.Clear()
         ' The "New scenario" entry is added only when not copying rings, so item positions shift.
         ' The selection therefore uses IndexOf instead of a fixed index.
@@ -57,13 +52,17 @@ Partial Public Class CreateRingSet5
                 Me.RingSetParametersControl.scenarioCombobox.SelectedIndex = Me.RingSetParametersControl.scenarioCombobox.Items.IndexOf(scenarioLabel)
             End If
         Next
+        'Restore combobox selection change handling (rings appended to a set stay in its scenario)
+        If Me._SaveToRingSet Is Nothing Then
+            AddHandler Me.RingSetParametersControl.scenarioCombobox.SelectedIndexChanged, AddressOf ringSetCombobox_SelectionChanged
+        End If
     End Sub
 
     Private Sub updateSectionParameters()
         ' The handler is detached while ReferenceLine and DrillRig are assigned. It is reattached
         ' only when both the path and the drill are set.
-        RemoveHandler Me.AddRingParametersControl.StopeLayoutParameters.PropertyChanged, AddressOf StopeLayoutParametersControl_PropertyChanged
-        Dim isValidSectionParameters = Me._referencePath IsNot Nothing And Me._globalDrill IsNot Nothing
+        RemoveHandler Me.AddRingParametersControl.StopeLayoutParameters.PropertyChanged, AddressOf Parameters_PropertyChanged
+        Dim isValidSectionParameters = Me._referenceLine IsNot Nothing And Me._Drill IsNot Nothing
 
         Dim inputControls As Control() = {Me.okButton}
         For i = 0 To inputControls.Length - 1
@@ -72,14 +71,14 @@ Partial Public Class CreateRingSet5
 
         If Not isValidSectionParameters Then Exit Sub
 
-        Me.AddRingParametersControl.StopeLayoutParameters.ReferenceLine = Me._referencePath
-        Me.AddRingParametersControl.StopeLayoutParameters.DrillRig = Me._globalDrill
+        Me.AddRingParametersControl.StopeLayoutParameters.ReferenceLine = Me._referenceLine
+        Me.AddRingParametersControl.StopeLayoutParameters.DrillRig = Me._Drill
 
         Me._isValidReferenceLine = isValidSectionParameters
 
         Me.ChargesParametersControl.HoleRadius = Me.HolesParametersControl.DrillingParameters.HoleRadius
 
-        AddHandler Me.AddRingParametersControl.StopeLayoutParameters.PropertyChanged, AddressOf StopeLayoutParametersControl_PropertyChanged
+        AddHandler Me.AddRingParametersControl.StopeLayoutParameters.PropertyChanged, AddressOf Parameters_PropertyChanged
     End Sub
 
     Private Sub removeRingSet()
@@ -104,35 +103,38 @@ Partial Public Class CreateRingSet5
                 Me._ringSet_AutoSelectRingsToGenerate = Nothing
             End If
         End SyncLock
-        SyncLock Me._generatedRings_AutoSelectRingsToGenerate
-            Me._generatedRings_AutoSelectRingsToGenerate.Clear()
+        SyncLock Me.dicedBunchOfNewRings
+            Me.dicedBunchOfNewRings.Clear()
         End SyncLock
         Dim dialogueContext = SynchronizationContext.Current
         _cancellationTokenSource = New CancellationTokenSource()
         Me.okButton.Enabled = False
-        resetParameters()
-        appendToTextToFeedback(My.Resources.UI_Strings.str_Generating_Rings, Color.Black)
+        ClearOutputText()
+        PostNotification(My.Resources.UI_Strings.str_Generating_Rings, Color.Black)
         Dim direction = CType(Me.RingSetParametersControl.drillDirectionCombobox.SelectedEnumValue, Views.Controls.RingSetParametersControl.DrillDirection)
-        _thread = New Thread(Sub() generateRings(dialogueContext, direction))
-        _thread.Start()
+        lastGenThread = New Thread(Sub() generateRings(dialogueContext, direction))
+        lastGenThread.Start()
     End Sub
 
     Private Sub generateRings(ByVal dialogueContext As SynchronizationContext, ByVal direction As Views.Controls.RingSetParametersControl.DrillDirection)
         If _cancellationTokenSource Is Nothing Then Exit Sub
         If Me._copyFromExistingRings Then
-            generateCopiedRingHoles(dialogueContext, createRingSet(Me.RingSetParametersControl.ringSetNameTextbox.Text, direction), _cancellationTokenSource.Token)
+            GenerateRingSet(dialogueContext, createRingSet(Me.RingSetParametersControl.ringSetNameTextbox.Text, direction), _cancellationTokenSource.Token)
         Else
             generateHoles(dialogueContext, createRingSet(Me.RingSetParametersControl.ringSetNameTextbox.Text, direction), _cancellationTokenSource.Token)
         End If
     End Sub
 
     Private Sub regenerateRingSet()
-        If Me._isValidReferenceLine Then
+        ' A new ring set (no set to append to) is created afresh on each generation.
+        If Me._isValidReferenceLine AndAlso Me._ringSet2 Is Nothing Then
+            addRingSet()
+        ElseIf Me._isValidReferenceLine Then
             If _cancellationTokenSource IsNot Nothing Then
                 _cancellationTokenSource.Cancel()
                 ' The old worker must stop before _ringSet2 is removed and mutated below. The
                 ' worker checks the token after each ring.
-                _thread.Join()
+                lastGenThread.Join()
             End If
             Dim dialogueContext = SynchronizationContext.Current
             _cancellationTokenSource = New CancellationTokenSource()
@@ -164,21 +166,21 @@ Partial Public Class CreateRingSet5
             ' This snapshot is taken before generateHoles adds rings. The next regenerate
             ' therefore keeps only these entities.
             Me._generatedRings = New List(Of RingEntity)(Me._ringSet2.RingEntities)
-            resetParameters()
-            appendToTextToFeedback(My.Resources.UI_Strings.str_Generating_Rings, Color.Black)
-            _thread = New Thread(Sub() generateHoles(dialogueContext, Me._ringSet2, _cancellationTokenSource.Token))
-            _thread.Start()
+            ClearOutputText()
+            PostNotification(My.Resources.UI_Strings.str_Generating_Rings, Color.Black)
+            lastGenThread = New Thread(Sub() generateHoles(dialogueContext, Me._ringSet2, _cancellationTokenSource.Token))
+            lastGenThread.Start()
         End If
     End Sub
 
     Private Function createRingSet(ByVal ringSetName As String, ByVal direction As Views.Controls.RingSetParametersControl.DrillDirection) As RingSet
         ' The new path is built from per-point Clone() results with a fixed black, solid, 1.0
         ' style and a DateTime.Now timestamp.
-        Dim referenceLine = New AegisPath(Me._referencePath.points.Select(Function(point) point.Clone()).ToList(), Me._referencePath.color, Me._referencePath.Id, Me._referencePath.SourceFile, DateTime.Now, String.Empty, True, New LineStyle2 With {.Color = Color.Black, .DashStyle = DashStyle.Solid, .Thickness = 1.0F}, New List(Of String)())
-        Dim newRingSet = New RingSet(ringSetName, RingSet.SourceType.Generated, "", referenceLine, Me._globalDrill)
+        Dim referenceLine = New AegisPath(Me._referenceLine.points.Select(Function(point) point.Clone()).ToList(), Me._referenceLine.color, Me._referenceLine.Id, Me._referenceLine.SourceFile, DateTime.Now, String.Empty, True, New LineStyle2 With {.Color = Color.Black, .DashStyle = DashStyle.Solid, .Thickness = 1.0F}, New List(Of String)())
+        Dim newRingSet = New RingSet(ringSetName, RingSet.SourceType.Generated, "", referenceLine, Me._Drill)
         Dim voidMeshes = _global.ActiveProject.GetAllMeshesOfType(AegisMesh.MeshType.Void)
 
-        newRingSet.StopeOutline = Me._outline
+        newRingSet.StopeOutline = Me._stopeOutline
         newRingSet.RingNamingConvention = New RingNamingConvention(_global.ActiveProject.RingNamingConvention.Clone())
         newRingSet.HoleNamingConvention = _global.ActiveProject.HoleNamingConvention.Clone()
         newRingSet.StopeLayoutParameters = Me.AddRingParametersControl.StopeLayoutParameters.Clone()
@@ -191,19 +193,19 @@ Partial Public Class CreateRingSet5
         newRingSet.LoadingParameters = Me.ChargesParametersControl.LoadingParameters.Clone()
         newRingSet.PrimingParameters = Me.PrimersAndDetonatorsControl.PrimingParameters.Clone()
 
-        newRingSet.OffsetLine = Me._offsetPath
+        newRingSet.OffsetLine = Me._offsetLine
         newRingSet.CreateRingGenerator(voidMeshes, _global.ActiveProject.GetAllMeshesOfType(AegisMesh.MeshType.Contact))
         newRingSet.CreateDrillPlacementModule(voidMeshes)
 
         ' Only Up clears Downholes. Any direction not listed here leaves the RingSet defaults
         ' unchanged.
         If direction = Views.Controls.RingSetParametersControl.DrillDirection.TargetLine Then
-            newRingSet.TargetLine = Me._targetPath
-        ElseIf direction = Views.Controls.RingSetParametersControl.DrillDirection.Up Then
+            newRingSet.TargetLine = Me._targetLine
+        ElseIf direction = Views.Controls.RingSetParametersControl.DrillDirection.UpHoles Then
             newRingSet.Downholes = False
         ElseIf direction = Views.Controls.RingSetParametersControl.DrillDirection.CustomAngle OrElse direction = Views.Controls.RingSetParametersControl.DrillDirection.CustomStartEndAngle Then
-            Dim startAngle As Double = getStartAngle()
-            Dim endAngle As Double = getEndAngle()
+            Dim startAngle As Double = _DrillDirection_StartAngle
+            Dim endAngle As Double = _DrillDirection_EndAngle
             ' When the two angles are more than π apart, the larger one is shifted down by 2π so
             ' the span between them is the short way round. For example, a start of 6.11 rad and
             ' an end of 0.17 rad differ by 5.94. The start becomes -0.17, so the span is 0.34 rad
@@ -216,7 +218,7 @@ Partial Public Class CreateRingSet5
                 End If
             End If
 
-            Dim startPoint = Me._referencePath.getPointAt(newRingSet.StopeLayoutParameters.StartOffset / Me._referencePath.length)
+            Dim startPoint = Me._referenceLine.getPointAt(newRingSet.StopeLayoutParameters.StartOffset / Me._referenceLine.length)
             Dim startNormal = Vector3.CreateNormalVector(newRingSet.StopeLayoutParameters.StartAzimuth, newRingSet.StopeLayoutParameters.StartDump)
             Dim lateralAxis = Vector3.Up.crossProduct(startNormal).norm()
             Dim verticalAxis = startNormal.crossProduct(lateralAxis).norm()
@@ -224,7 +226,7 @@ Partial Public Class CreateRingSet5
             ' 0 points along verticalAxis, and positive angles turn toward lateralAxis.
             Dim startDirection = Math.Sin(startAngle) * lateralAxis + Math.Cos(startAngle) * verticalAxis
 
-            Dim endPoint = Me._referencePath.getPointAt(1.0 - newRingSet.StopeLayoutParameters.EndOffset / Me._referencePath.length)
+            Dim endPoint = Me._referenceLine.getPointAt(1.0 - newRingSet.StopeLayoutParameters.EndOffset / Me._referenceLine.length)
             Dim endNormal = Vector3.CreateNormalVector(newRingSet.StopeLayoutParameters.EndAzimuth, newRingSet.StopeLayoutParameters.EndDump)
             lateralAxis = Vector3.Up.crossProduct(endNormal).norm()
             verticalAxis = endNormal.crossProduct(lateralAxis).norm()
@@ -254,10 +256,10 @@ Partial Public Class CreateRingSet5
     End Function
 
     Private Sub generateHoles(ByVal dialogueContext As SynchronizationContext, ByVal currentRingSet As RingSet, ByVal cancellationToken As CancellationToken)
-        ' A cancellation requested before work starts posts ringGenerationCancelled. A null ring
+        ' A cancellation requested before work starts posts ShowStatusStopCheck1. A null ring
         ' set or an empty Burden list exits without posting anything.
         If cancellationToken.IsCancellationRequested Then
-            dialogueContext.Post(AddressOf ringGenerationCancelled, Nothing)
+            dialogueContext.Post(AddressOf ShowStatusStopCheck1, Nothing)
             Exit Sub
         End If
         If currentRingSet Is Nothing Then Exit Sub
@@ -271,8 +273,8 @@ Partial Public Class CreateRingSet5
             ' The handler is detached so that adding rings below does not raise it.
             currentRingSet.RemoveRingEntitiesCollectionChangedHandler()
 
-            Dim startLoc As Double = parameters.StartOffset / _referencePath.length
-            Dim endLoc As Double = 1.0 - parameters.EndOffset / _referencePath.length
+            Dim startLoc As Double = parameters.StartOffset / _referenceLine.length
+            Dim endLoc As Double = 1.0 - parameters.EndOffset / _referenceLine.length
 
             ' Without dicing the value stays -1. With dicing it starts at 1 and toggles before
             ' each ring, giving 0, 1, 0 and so on.
@@ -286,7 +288,7 @@ Partial Public Class CreateRingSet5
                 addFirstRing = False
             End If
 
-            Dim locations = getRingLocations(dialogueContext, startLoc, endLoc, _referencePath, parameters.Burden, currentRingSet.Downholes, parameters)
+            Dim locations = CreateRingEntities(dialogueContext, startLoc, endLoc, _referenceLine, parameters.Burden, currentRingSet.Downholes, parameters)
             ' The first location is dropped only when continuing a set. A fresh set keeps it.
             If Not addFirstRing AndAlso locations.Count > 0 Then locations.RemoveAt(0)
 
@@ -295,19 +297,19 @@ Partial Public Class CreateRingSet5
                 ' Only Burden(0) is used, so the spacing is taken as uniform. For example, with
                 ' length 100, burden 3, 10 rings and start offset 5, the space left is 100 - 3*9 -
                 ' 5 = 68. An end offset of 2 becomes 68, so endLoc is 0.32.
-                Dim spaceThatWillBeLeft = _referencePath.length - parameters.Burden(0) * (ringLimit - 1.0) - parameters.StartOffset
+                Dim spaceThatWillBeLeft = _referenceLine.length - parameters.Burden(0) * (ringLimit - 1.0) - parameters.StartOffset
                 Dim newEndOffset = parameters.EndOffset
                 If parameters.EndOffset < spaceThatWillBeLeft Then newEndOffset = spaceThatWillBeLeft
                 ' startLoc is reset to the start offset here, even when continuing an existing
                 ' set.
-                startLoc = parameters.StartOffset / _referencePath.length
-                endLoc = 1.0 - newEndOffset / _referencePath.length
+                startLoc = parameters.StartOffset / _referenceLine.length
+                endLoc = 1.0 - newEndOffset / _referenceLine.length
                 locations = locations.GetRange(0, ringLimit)
             End If
 
             Dim count = 0
             For Each ringLocation In locations
-                Dim newRing = createNewRingEntity(ringLocation, startLoc, endLoc, currentRingSet.Downholes, parameters)
+                Dim newRing = CreatePrototypeRingEntity(ringLocation, startLoc, endLoc, currentRingSet.Downholes, parameters)
                 newRing.DrillingParameters = currentRingSet.DrillingParameters.Clone()
                 If parameters.Dice Then
                     dicing = (dicing + 1) Mod 2
@@ -319,34 +321,34 @@ Partial Public Class CreateRingSet5
                 currentRingSet.RingEntities.Add(newRing)
                 currentRingSet.SetupNewRing(newRing, cancellationToken)
                 If newRing.ErrorData IsNot Nothing Then
-                    appendToTextToFeedback(dialogueContext, String.Format(My.Resources.UI_Strings.str_Error1, newRing.Id, newRing.ErrorData.Message), Color.Red)
+                    PostNotification(dialogueContext, String.Format(My.Resources.UI_Strings.str_Error1, newRing.Id, newRing.ErrorData.Message), Color.Red)
                     failedCount += 1
                 ElseIf newRing.Ring Is Nothing Then
-                    appendToTextToFeedback(dialogueContext, String.Format(My.Resources.UI_Strings.str_Error_Ring_Generation_Failure, newRing.Id), Color.Red)
+                    PostNotification(dialogueContext, String.Format(My.Resources.UI_Strings.str_Error_Ring_Generation_Failure, newRing.Id), Color.Red)
                     failedCount += 1
                 Else
                     successCount += 1
                     ' This lock is shared with addRingSet, which clears the list under the same
                     ' lock. The list receives a new RingEntity wrapping Ring.Clone().
-                    SyncLock _generatedRings_AutoSelectRingsToGenerate
-                        _generatedRings_AutoSelectRingsToGenerate.Add(New RingEntity(newRing.Ring.Clone()))
+                    SyncLock dicedBunchOfNewRings
+                        dicedBunchOfNewRings.Add(New RingEntity(newRing.Ring.Clone()))
                     End SyncLock
-                    If Not Me._useForegroundThreadRingGeneration Then dialogueContext.Post(AddressOf generatedRingsControlChanged, Nothing)
+                    If Not Me._useForegroundThreadRingGeneration Then dialogueContext.Post(Sub(state) RingsUpdate(), Nothing)
                 End If
                 ' Cancellation is checked only after a ring has been added and set up, so that
                 ' ring stays in the set.
                 If cancellationToken.IsCancellationRequested Then
-                    dialogueContext.Post(AddressOf enableUserInputControls, Nothing)
+                    dialogueContext.Post(AddressOf ShowStatusStopCheck1, Nothing)
                     cancellationToken.ThrowIfCancellationRequested()
                 End If
                 ' The percentage is computed before count is incremented, so four locations report
                 ' 0, 25, 50 and 75. An empty list never enters the loop, so there is no division
                 ' by zero.
                 Dim percentage As Integer = CInt(count / locations.Count * 100.0)
-                dialogueContext.Post(Sub(state) updateProgressBar(percentage), Nothing)
+                dialogueContext.Post(Sub(state) ShowGenerationProgress(percentage), Nothing)
                 count += 1
             Next
-            dialogueContext.Post(Sub(state) generateHolesFinished(currentRingSet, successCount, failedCount), Nothing)
+            dialogueContext.Post(Sub(state) ShowGenerationSummary(currentRingSet, successCount, failedCount), Nothing)
         Catch ex As Exception
             ' The collection-changed handler is reattached on any exception. Only
             ' OperationCanceledException is swallowed; every other exception is rethrown.
@@ -361,7 +363,7 @@ Partial Public Class CreateRingSet5
         Me._rings = Me.AddRingParametersControl.copyRingPlaneTree.GeneratedRings
         ' The flag is set before reloading the preview.
         Me._isPreviewChanging = True
-        reloadPreviewRingsUsingAddRingParameters()
+        regenerateRingSet()
     End Sub
 
 #End Region

@@ -12,7 +12,6 @@ Partial Public Class CreateRingSet5
     Inherits ChildFormSuperClass
     Implements INotifyPropertyChanged
 
-    Private drillingPlanes As List(Of RingEntity)
     Private selectedPath As AegisPath
     Private lastGenThread As Thread
     Private wasRingOffsMoDe As Boolean
@@ -31,7 +30,7 @@ Partial Public Class CreateRingSet5
         Try
             Dim copyRings As New List(Of Ring)
 
-            For Each baseringplane As RingEntity In drillingPlanes
+            For Each baseringplane As RingEntity In _rings
                 copyRings.Add(baseringplane.Ring.Clone())
             Next
 
@@ -76,7 +75,7 @@ Partial Public Class CreateRingSet5
                 newring.HoleNamingConvention = ringSet.HoleNamingConvention.Clone()
 
                 ringSet.RingEntities.Add(newring)
-                ringSet.SetupNewRing(newring)
+                ringSet.SetupNewRing(newring, cancelToken)
                 ringSet.ReDrill(newring, cancelToken, False, False)
 
                 If newring.ErrorData IsNot Nothing Then
@@ -100,7 +99,7 @@ Partial Public Class CreateRingSet5
                     ' callback is queued. Rings added meanwhile stay in the list until a later
                     ' callback picks them up.
                     If Not changePrimeerAndLoader Then
-                        syncContext.Post(AddressOf RingsUpdateCallback, Nothing)
+                        syncContext.Post(Sub(state) RingsUpdate(), Nothing)
                     End If
                 End If
 
@@ -300,7 +299,7 @@ Partial Public Class CreateRingSet5
             ' The ring set is created and added to the scenario on the first batch only.
             If Me._ringset Is Nothing Then
                 'create a new ring set
-                Me._ringset = AddRingSet(Me.RingSetParametersControl.ringSetNameTextbox.Text,
+                Me._ringset = createRingSet(Me.RingSetParametersControl.ringSetNameTextbox.Text,
                                          CType(Me.RingSetParametersControl.drillDirectionCombobox.SelectedEnumValue, Views.Controls.RingSetParametersControl.DrillDirection))
                 Me._ringset.Visible = True
                 SyncLock _global
@@ -321,25 +320,26 @@ Partial Public Class CreateRingSet5
                 dicedBunchOfNewRings.Clear()
             End SyncLock
 
+            ' DoEvents below may run the generation summary, which replaces the previewed set.
+            Dim preview As RingSet = Me._ringset
             For Each ringEntity As RingEntity In newRings
                 Me._ringset.RingEntities.Add(ringEntity)
                 Application.DoEvents()
                 ' DoEvents lets other UI messages run mid-loop. If the worker is no longer alive,
-                ' or _ringset was cleared, the whole set is taken back out of the scenario and the
-                ' flag reset.
-                If Not Me.lastGenThread.IsAlive OrElse Me._ringset Is Nothing Then
+                ' or _ringset no longer is the previewed set, the preview is taken back out of the
+                ' scenario and the flag reset; a set the summary put in its place stays.
+                If Not Me.lastGenThread.IsAlive OrElse Me._ringset IsNot preview Then
                     'generation cancelled
                     SyncLock _global
-                        If Me._ringset IsNot Nothing AndAlso
+                        If Me._ringset Is preview AndAlso
                             _global.ActiveProject.ActiveScenario.RingSets.Contains(Me._ringset) Then
                             _global.ActiveProject.ActiveScenario.RingSets.Remove(Me._ringset)
                         End If
-                        Me._ringset = Nothing
+                        If Me._ringset Is preview Then Me._ringset = Nothing
                         Me.changePrimeerAndLoader = False
                         Return
                     End SyncLock
                 End If
-                Me._ringset.RingEntities.Add(ringEntity)
                 Me._ringset.SelectedRing = Me._ringset.RingEntities.Last
             Next
 
@@ -396,7 +396,7 @@ Partial Public Class CreateRingSet5
             AddHandler PrimersAndDetonatorsControl.PrimingParameters.PropertyChanged, AddressOf Parameters_PropertyChanged
             AddHandler ChargesParametersControl.LoadingParameters.PropertyChanged, AddressOf Parameters_PropertyChanged
             wasRingOffsMoDe = True
-            UpdateControlStates()
+            UpdateParameterControlsEnabled()
 
             ' True marks Ctrl+Shift+R as handled, so the base class never sees it.
             Return True
@@ -416,9 +416,30 @@ Partial Public Class CreateRingSet5
 
         ' The dialog may have built new lines, so the name, button state and path selection are
         ' refreshed.
-        RefreshRingSetName()
+        frmCreateRingSet4_ActiveRingSetChanged(Me, EventArgs.Empty)
         _SetDrillPlaneButtonEnabled()
         RefreshPathSelection()
+    End Sub
+
+    ''' <summary>
+    ''' The window's ring set takes a name that no other ring set of the scenario has; the name box
+    ''' shows it, and renaming there renames the set (ringSetBuffer).
+    ''' </summary>
+    Private Sub BeforeRingSetAdded()
+        ringSetBuffer = Me._ringSet
+        frmCreateRingSet4_ActiveRingSetChanged(Me, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>OK, which keeps the generated rings, is usable once a reference line and a rig are set and rings were generated.</summary>
+    Private Sub _SetDrillPlaneButtonEnabled()
+        okButton.Enabled = _isValidReferenceLine AndAlso _ringSet IsNot Nothing AndAlso _ringSet.RingEntities.Count > 0
+    End Sub
+
+    ''' <summary>The reference, target and offset line lists are filled again from the project's lines.</summary>
+    Private Sub RefreshPathSelection()
+        InitializeReferenceLineCombobox()
+        InitializeTargetLineCombobox()
+        InitializeOffsetLineCombobox()
     End Sub
 
     Private Sub OffsetModeButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles OffsetModeButton.Click
@@ -426,21 +447,131 @@ Partial Public Class CreateRingSet5
             ' Offset mode is turned on only when the dialog returns OK.
             If dlg.ShowDialog(Me) = DialogResult.OK Then
                 wasRingOffsMoDe = True
-                UpdateControlStates()
+                UpdateParameterControlsEnabled()
             End If
         End Using
     End Sub
 
+#Region "Generation callbacks (posted by the workers to the window's thread)"
+
+    Private _titleBeforeGeneration As String
+
+    ''' <summary>The share of rings done, shown in the window's title while the rings are generated.</summary>
+    Private Sub ShowGenerationProgress(ByVal percentage As Integer)
+        If _titleBeforeGeneration Is Nothing Then _titleBeforeGeneration = Text
+        Text = String.Format("{0} - {1} {2}%", _titleBeforeGeneration, My.Resources.UI_Strings.str_Generating_Rings, percentage)
+    End Sub
+
+    Private Sub RestoreTitle()
+        If _titleBeforeGeneration IsNot Nothing Then Text = _titleBeforeGeneration
+        _titleBeforeGeneration = Nothing
+    End Sub
+
+    ''' <summary>The generation was cancelled: said in the output, and the window can be used again.</summary>
+    Private Sub ShowStatusStopCheck1(ByVal state As Object)
+        RestoreTitle()
+        PostNotification(My.Resources.UI_Strings.str_Canceling_Operation, Color.Red)
+        okButton.Enabled = _ringSet IsNot Nothing AndAlso _ringSet.RingEntities.Count > 0
+    End Sub
+
+    ''' <summary>
+    ''' The generation finished: the drill's limits and each ring's empty, unprimed or small holes
+    ''' are reported, with the counts, lengths and masses; the generated set replaces the previewed
+    ''' one in the active scenario and becomes its active ring set, with the ring chosen before
+    ''' (else the middle one) selected.
+    ''' </summary>
+    Private Sub ShowGenerationSummary(ByVal ringSet As RingSet, ByVal generatedCount As Integer, ByVal errorCount As Integer)
+        ' A summary posted just before the window closed must not put the set back into the scenario.
+        If IsDisposed Then Return
+        RestoreTitle()
+        SyncLock _global
+            If ringSet.Drill IsNot Nothing Then
+                If ringSet.Drill.AvailableHoleDiameters.Count = 0 Then
+                    PostNotification(String.Format(My.Resources.UI_Strings.str_Error_The_selected_drill_doesn_have, ringSet.Drill.ID), Color.Red)
+                    errorCount += 1
+                End If
+                If ringSet.Drill.MaximumHoleLength < 10.0R Then
+                    Dim lengthConverter As New LengthConverter(Length.Unit.Meter, Length.Unit.Foot)
+                    Dim metric As Boolean = _global.ActiveProject.Metric
+                    Dim maxLength As Double = If(metric, ringSet.Drill.MaximumHoleLength, lengthConverter.ConvertFromBase(ringSet.Drill.MaximumHoleLength))
+                    PostNotification(String.Format(My.Resources.UI_Strings.str_Warning_The_selected_drill_has, ringSet.Drill.ID, New UUBase.Common.Math.Rounding().Round(maxLength),
+                                                   If(metric, lengthConverter.BaseUnit, lengthConverter.TargetUnit)), Color.Blue)
+                End If
+            End If
+
+            If ringSet.RingEntities.Count = 0 Then
+                PostNotification(String.Format(My.Resources.UI_Strings.str_Error_No_rings_generated_Errors, errorCount.ToString()), Color.Red)
+            Else
+                PostNotification(My.Resources.UI_Strings.str_Ring_generation_complete & vbCrLf &
+                                 String.Format(My.Resources.UI_Strings.str_Ring_generation_complete_amount_rings, generatedCount.ToString()), Color.Black)
+                If errorCount > 0 Then PostNotification(String.Format(My.Resources.UI_Strings.str_Errors, errorCount.ToString()), Color.Red)
+
+                Dim metric As Boolean = _global.ActiveProject.Metric
+                Dim diameterConverter As New LengthConverter(Length.Unit.Millimeter, Length.Unit.Inch)
+                For Each entity As RingEntity In ringSet.RingEntities
+                    If entity.Ring Is Nothing Then Continue For
+                    If entity.Ring.GetHolesWithNoCharge().Count > 0 Then
+                        PostNotification(String.Format(My.Resources.UI_Strings.str_Warning_ring_contains_empty_holes, entity.Id), Color.Blue)
+                    End If
+                    If entity.Ring.GetHolesWithMissingPrimers().Count > 0 Then
+                        PostNotification(String.Format(My.Resources.UI_Strings.str_Warning_ring_contains_charged_holes, entity.Id), Color.Blue)
+                    End If
+                    ' Holes under 25 mm across (radius in metres).
+                    If entity.Ring.Holes.Any(Function(hole) hole.Radius * 2000.0R < 25.0R) Then
+                        PostNotification(String.Format(My.Resources.UI_Strings.str_Warning_ring_contains_holes_with, entity.Id,
+                                                       If(metric, 25.0R, diameterConverter.ConvertFromBase(25.0R)),
+                                                       If(metric, diameterConverter.BaseUnit, diameterConverter.TargetUnit)), Color.Blue)
+                    End If
+                Next
+                PostNotification(String.Format(My.Resources.UI_Strings.str_holes1, ringSet.HoleCount.ToString(), DistanceDisplayString(ringSet.LengthDrilled)), Color.Black)
+                PostNotification(String.Format(My.Resources.UI_Strings.str_charges1, ringSet.ChargeCount.ToString(), _WeightDisplayString(ringSet.MassOfExplosives)), Color.Black)
+                ringSet.AttachRingEntitiesCollectionChangedHandler()
+            End If
+
+            ' The generated set takes the previewed set's place in the active scenario.
+            Dim scenario As Scenario = _global.ActiveProject.ActiveScenario
+            If _ringSet IsNot Nothing AndAlso _ringSet IsNot ringSet AndAlso scenario.RingSets.Contains(_ringSet) Then
+                scenario.RingSets.Remove(_ringSet)
+            End If
+            _ringSet = ringSet
+            ringSet.Visible = True
+            If Not scenario.RingSets.Contains(ringSet) Then scenario.RingSets.Add(ringSet)
+            scenario.ActiveRingSet = ringSet
+        End SyncLock
+
+        If ringSet.RingEntities.Count > 0 Then
+            ' An unset or stale index falls back to the middle ring.
+            If _currentRingIndex < 0 OrElse _currentRingIndex >= ringSet.RingEntities.Count Then
+                _currentRingIndex = ringSet.RingEntities.Count \ 2
+            End If
+            ringSet.SelectedRing = ringSet.RingEntities(_currentRingIndex)
+            RemoveHandler ringSet.PropertyChanged, AddressOf _ringSet_PropertyChanged
+            AddHandler ringSet.PropertyChanged, AddressOf _ringSet_PropertyChanged
+            okButton.Enabled = True
+        End If
+    End Sub
+
+    ''' <summary>The ring chosen in the generated set is remembered for the next generation.</summary>
+    Private Sub _ringSet_PropertyChanged(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
+        Dim generated As RingSet = TryCast(sender, RingSet)
+        If generated IsNot Nothing AndAlso e.PropertyName = RingSet.SELECTED_RING_PROPERTY_IDENTIFIER AndAlso generated.SelectedRing IsNot Nothing Then
+            _currentRingIndex = generated.RingEntities.IndexOf(generated.SelectedRing)
+        End If
+    End Sub
+
+#End Region
+
 #Region "SaveRestoreOptions"
 
-    Public Shared Function LoadfromSaveObject(data As DataSaveClass) As StopeMetaLayoutParameter
-        Return DataSaveClass.LoadToCreateRingSetFormSettings(data)
+
+    ''' <summary>The parameter sets of a saved template, its products and rig found in the active repository.</summary>
+    Public Function LoadfromSaveObject(data As DataSaveClass) As StopeMetaLayoutParameter
+        Return DataSaveClass.LoadToCreateRingSetFormSettings(data, _global.ActiveRepository)
     End Function
 
+    ''' <summary>A template of the window's parameters, named after the ring set.</summary>
     Public Function GetDataSaveObject() As DataSaveClass
-        Return New DataSaveClass(ChargesParametersControl.LoadingParameters, HolesParametersControl.DrillingParameters,
-                                 AddRingParametersControl.StopeLayoutParameters, PrimersAndDetonatorsControl.PrimingParameters,
-                                 GetOutputSettings(), HighlightAppearanceMode())
+        Return GetDataSaveObject(RingSetParametersControl.ringSetNameTextbox.Text)
     End Function
 
 

@@ -32,8 +32,8 @@ Partial Public Class CreateRingSet5
         Return New DataSaveClass(Me.ChargesParametersControl.LoadingParameters,
                                  Me.HolesParametersControl.DrillingParameters,
                                  Me.AddRingParametersControl.StopeLayoutParameters,
-                                 Me.PrimersAndDetonatorsControl.PrimingParameters, GetCustomDrillAngle2(),
-                                 GetCustomDrillAngle(), name, _global.ActiveProject.Header.CreatedBy, Date.UtcNow)
+                                 Me.PrimersAndDetonatorsControl.PrimingParameters, _DrillDirection_StartAngle,
+                                 _DrillDirection_EndAngle, name, _global.ActiveProject.Header.CreatedBy, Date.UtcNow)
     End Function
 #End Region
 
@@ -198,23 +198,22 @@ Partial Public Class CreateRingSet5
 
         ElseIf newDataSaveObject.DrillEndAngle.EffectivelyEquals(newDataSaveObject.DrillStartAngle, 0.00001) Then
             RingSetParametersControl.drillDirectionCombobox.SelectedEnumValue = Views.Controls.RingSetParametersControl.DrillDirection.CustomAngle
-            SetCustomDrillAngle(newDataSaveObject.DrillEndAngle)
-            SetCustomDrillAngle2(newDataSaveObject.DrillStartAngle)
-
+            _DrillDirection_EndAngle = newDataSaveObject.DrillEndAngle
+            _DrillDirection_StartAngle = newDataSaveObject.DrillStartAngle
         Else
             RingSetParametersControl.drillDirectionCombobox.SelectedEnumValue = Views.Controls.RingSetParametersControl.DrillDirection.CustomStartEndAngle
-            SetCustomDrillAngle(newDataSaveObject.DrillEndAngle)
-            SetCustomDrillAngle2(newDataSaveObject.DrillStartAngle)
+            _DrillDirection_EndAngle = newDataSaveObject.DrillEndAngle
+            _DrillDirection_StartAngle = newDataSaveObject.DrillStartAngle
         End If
 
         ' Both angles are set again after the direction is chosen, so the angle boxes hold the
         ' saved values in every case, including up and down holes.
-        SetCustomDrillAngle2(newDataSaveObject.DrillStartAngle)
-        SetCustomDrillAngle(newDataSaveObject.DrillEndAngle)
-        SetArcVisibility()
+        _DrillDirection_StartAngle = newDataSaveObject.DrillStartAngle
+        _DrillDirection_EndAngle = newDataSaveObject.DrillEndAngle
+        UpdateGroupBoxes()
         ' This flag is true only when a path is present.
         _previouslyRingsetBeingCreated = _MMPL IsNot Nothing
-        OncustomOptionToggle()
+        frmCreateRingSet4_BeginRingSetDefinitionRequested(Me, EventArgs.Empty)
 
     End Sub
     Private Sub RestoreParametersButton_SaveButtonClicked(sender As Object, e As EventArgs) Handles RestoreParametersButton.SaveButtonClicked
@@ -258,6 +257,15 @@ Partial Public Class CreateRingSet5
 #End Region
 
 #Region "Controls"
+
+    ''' <summary>
+    ''' After a template is restored: its rig is chosen in the rig list (no selection when the list
+    ''' lacks it) and, with the reference line, goes into the restored layout parameters.
+    ''' </summary>
+    Private Sub GlobalParameterSetter()
+        InitializeDrillRigComboBox()
+        updateSectionParameters()
+    End Sub
 
 #End Region
 
@@ -363,5 +371,48 @@ Partial Public Class CreateRingSet5
     End Class
 
 #End Region
+
+    ''' <summary>
+    ''' The saved ring set parameter templates of the window (the Restore button's list), kept
+    ''' in the user's CreateRingSetParameters2.json.
+    ''' </summary>
+    Public Class CachedRingsetParameters2
+        Public Property RingSetParameters As New System.Collections.ObjectModel.ObservableCollection(Of IRestorableDataTransferObject)
+    End Class
+
+    ''' <summary>The four parameter sets a saved template gives back to the window's editors.</summary>
+    Public Class StopeMetaLayoutParameter
+        Public Property StopeLayoutParameters As UUBase.RingGeneration.StopeLayoutParameters
+        Public Property DrillingParameters As UUBase.RingGeneration.DrillingParameters
+        Public Property LoadingParameters As UUBase.RingGeneration.LoadingParameters
+        Public Property PrimingParameters As UUBase.RingGeneration.PrimingParameters
+    End Class
+
+    Partial Public Class DataSaveClass
+
+        ''' <summary>
+        ''' The template's parameter sets, with the explosive, primer, detonator and drill rig it names
+        ''' found by ID in the repository (Nothing when the repository no longer has them); a set the
+        ''' template lacks comes back with its defaults.
+        ''' </summary>
+        Public Shared Function LoadToCreateRingSetFormSettings(data As DataSaveClass, repository As UUBase.Data.Core.Files.CompressedFlatFileRepositoryService) As StopeMetaLayoutParameter
+            Dim result As New StopeMetaLayoutParameter()
+            result.DrillingParameters = If(data.DrillingParameter Is Nothing, New UUBase.RingGeneration.DrillingParameters(), data.DrillingParameter.ToParameters())
+            result.LoadingParameters = If(data.LoadingParameter Is Nothing, New UUBase.RingGeneration.LoadingParameters(),
+                                          data.LoadingParameter.ToParameters(FindById(repository?.Explosives.Items, data.LoadingParameter.ExplosiveId)))
+            result.PrimingParameters = If(data.PrimingParameter Is Nothing, New UUBase.RingGeneration.PrimingParameters(),
+                                          data.PrimingParameter.ToParameters(FindById(repository?.Primers.Items, data.PrimingParameter.PrimerId),
+                                                                             FindById(repository?.Detonators.Items, data.PrimingParameter.DetonatorId)))
+            result.StopeLayoutParameters = If(data.StopeLayoutParameter Is Nothing, New UUBase.RingGeneration.StopeLayoutParameters(),
+                                              data.StopeLayoutParameter.ToParameters(FindById(repository?.DrillRigs.Items, data.StopeLayoutParameter.DrillRigId)))
+            Return result
+        End Function
+
+        Private Shared Function FindById(Of T As UUBase.Common.Core.Interfaces.ICoreEntity)(items As IEnumerable(Of T), id As String) As T
+            If items Is Nothing OrElse String.IsNullOrEmpty(id) Then Return Nothing
+            Return items.FirstOrDefault(Function(item) String.Equals(item.ID, id))
+        End Function
+
+    End Class
 
 End Class

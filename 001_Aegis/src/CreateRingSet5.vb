@@ -236,6 +236,61 @@ Partial Public Class CreateRingSet5
 
 #End Region
 
+    ''' <summary>
+    ''' The ring set creation window for a new ring set of the active scenario, its rings placed at
+    ''' burden distances (copyFromExistingRings False) or copied from existing ring planes.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, viewport As CADViewportControl, copyFromExistingRings As Boolean)
+        Me.New(globalSettings, viewport, CType(Nothing, RingSet))
+        _copyFromExistingRings = copyFromExistingRings
+    End Sub
+
+    ''' <summary>
+    ''' The ring set creation window; with a ring set given (append rings) the generated rings
+    ''' continue that set, numbered after its last ring. The rings are previewed in the viewport.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, viewport As CADViewportControl, ringSet As RingSet)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _originalCADViewport = viewport
+        _currentCADView = viewport
+        syncThis = New Object()
+        _vRuleRingNamingConvention_ThreadLock = New Object()
+        _ringSetCollectionServiceLock = New Object()
+        dicedBunchOfNewRings = New List(Of RingEntity)()
+        notificationsCollection = New List(Of Tuple(Of String, Color))()
+        _rings = New List(Of RingEntity)()
+        _SaveToRingSet = ringSet
+        ' Cancel puts back the scenario and ring set active at opening.
+        _originalActiveScenario = globalSettings.ActiveProject.ActiveScenario
+        _goodringset = _originalActiveScenario.ActiveRingSet
+        If ringSet IsNot Nothing Then
+            _ringSet2 = ringSet
+            _firstRingNumber = ringSet.RingEntities.Count + 1
+            ' Cancel gives the appended set back its own rings and parameters.
+            genRings = New List(Of RingEntity)(ringSet.RingEntities)
+            backupStopeLayoutParameters = ringSet.StopeLayoutParameters
+            backupDrillingParameters = ringSet.DrillingParameters
+            backupLoadingParameters = ringSet.LoadingParameters
+            backupPrimingParameters = ringSet.PrimingParameters
+        End If
+
+        InitializeSuperToolTip()
+        InitializeUIElements()
+        IntializeForm()
+        LoadCacheRingsetParameters2()
+        AddHandler Me.FormClosing, AddressOf CreateRingSet5_FormClosing
+        AddHandler okButton.Click, AddressOf OKButton_Click
+        AddHandler cancelCreateRingSetButton.Click, AddressOf CancelButton_Click
+        AddHandler AddRingParametersControl.placementTypeCombobox.SelectedIndexChanged, AddressOf PlacementTypeChanged
+        AddHandler RingSetParametersControl.drillDirectionCombobox.SelectedIndexChanged, AddressOf frmCreateRingSet4_BeginRingSetDefinitionRequested
+        ' The info buttons beside the chosen explosive, primer, detonator and rig show its properties.
+        AddHandler ChargesParametersControl.explosiveDatabaseProductButton.Click, AddressOf ShowExplosivePropertiesViewButton_Click
+        AddHandler PrimersAndDetonatorsControl.openPrimerDatabaseItemButton.Click, AddressOf ShowPrimerPropertiesViewButton_Click
+        AddHandler PrimersAndDetonatorsControl.openDetonatorDatabaseButton.Click, AddressOf ShowDetonatorPropertiesViewButton_Click
+        AddHandler RingSetParametersControl.openDrillRigDatabaseButton.Click, AddressOf DrillRigInfoButton_Click
+    End Sub
+
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()>
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)

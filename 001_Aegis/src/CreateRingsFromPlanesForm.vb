@@ -220,6 +220,17 @@ Public Class CreateRingsFromPlanesForm
 
     Private m_view_model As ViewModel
 
+    ''' <summary>Rings of the ring set made at the selected planes (those crossing its reference line once).</summary>
+    Public Sub New(planes As IEnumerable(Of AegisPlane), ringSet As RingSet)
+        InitializeComponent()
+        m_view_model = New ViewModel(planes, ringSet, Me)
+        chk_flip.DataBindings.Add("Checked", m_view_model, ViewModel.FlipRingsPropertyName, False, DataSourceUpdateMode.OnPropertyChanged)
+        btn_apply.DataBindings.Add("Enabled", m_view_model, ViewModel.ApplyButtonIsEnabledPropertyName)
+        btn_OK.DataBindings.Add("Enabled", m_view_model, ViewModel.OKButtonIsEnabledPropertyName)
+        lbl_status.DataBindings.Add("Text", m_view_model, NameOf(ViewModel.ErrorStateMessage))
+        AddHandler HelpButtonClicked, AddressOf help_btn_Click
+    End Sub
+
     Private Sub OK_btn_Click(sender As System.Object, e As System.EventArgs) Handles btn_OK.Click
         Me.m_view_model.CreateNewRingCommand()
 

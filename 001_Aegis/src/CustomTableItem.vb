@@ -11,7 +11,7 @@ Public MustInherit Class CustomTableItem
   Private _columns As Boolean
   Protected _showTotals As Boolean
   Private _CURRENT_VERSION As Integer = 2
-  Private ReadOnly _versionMapping As New Dictionary(Of Integer, Integer) From {{2023000, 1}} ' maps release version to file version
+  Private ReadOnly _versionMapping As New Dictionary(Of Integer, Integer) From {{71, 2}} ' maps release version to file version
   Public Sub New()
     MyBase.New()
   End Sub

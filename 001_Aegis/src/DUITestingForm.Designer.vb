@@ -223,7 +223,7 @@ Partial Class DUITestingForm
         '
         Me.DoubleUnitInput37.BackColor = System.Drawing.Color.Transparent
         Me.DoubleUnitInput37.BaseValue = 2.0R
-        Me.DoubleUnitInput37.DisplayState = CalteNor.IDisplayErrorHighlight.State.Warnings
+        Me.DoubleUnitInput37.DisplayState = CalteNor.IDisplayErrorHighlight.State.Errors
         Me.DoubleUnitInput37.DisplayValue = 2.0R
         Me.DoubleUnitInput37.InitialValue = 2.0R
         Me.DoubleUnitInput37.IsInputReadOnly = False
@@ -310,7 +310,7 @@ Partial Class DUITestingForm
         '
         Me.DoubleUnitInput310.BackColor = System.Drawing.Color.Transparent
         Me.DoubleUnitInput310.BaseValue = 2.0R
-        Me.DoubleUnitInput310.DisplayState = CalteNor.IDisplayErrorHighlight.State.Warnings
+        Me.DoubleUnitInput310.DisplayState = CalteNor.IDisplayErrorHighlight.State.Errors
         Me.DoubleUnitInput310.DisplayValue = 2.0R
         Me.DoubleUnitInput310.InitialValue = 2.0R
         Me.DoubleUnitInput310.IsInputReadOnly = True

@@ -290,7 +290,7 @@ Partial Public Class DebugForm
     Private Sub btn_plan_view_grid_settings_Click(sender As Object, e As EventArgs) Handles btn_plan_view_grid_settings.Click
         ' Opened without blocking, owned by this form, and given the active ring set's plan-view
         ' grid settings.
-        Dim form As New GridDisplaySettingsForm(_global, _global.ActiveProject.ActiveScenario.ActiveRingSet.DisplaySettings.PlanViewDisplaySettings.GridDisplaySettings, False, True)
+        Dim form As New OriginGridSettingsForm(_global, _global.ActiveProject.ActiveScenario.ActiveRingSet.DisplaySettings.PlanViewDisplaySettings.GridDisplaySettings)
         form.Show(Me)
     End Sub
 

@@ -38,9 +38,9 @@ Partial Public Class DebugForm
     End Sub
 
     Private Sub RunDatamineForm(sender As Object, e As EventArgs) Handles Button1.Click
-        Dim fileName = GetDatamineFileToOpen()
-        ' A Nothing file name opens no form.
-        If fileName IsNot Nothing Then
+        Dim fileName = GetDataminePath()
+        ' A cancelled pick (empty name) opens no form.
+        If Not String.IsNullOrEmpty(fileName) Then
             HideAndShowNewChild(New DatamineForm(_global, fileName))
         End If
     End Sub

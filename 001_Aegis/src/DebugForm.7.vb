@@ -13,8 +13,8 @@ Partial Public Class DebugForm
     Private _flatFileservice As UUBase.Data.Core.Files.CompressedFlatFileRepositoryService
 
     Private Sub OnButtonClick(sender As Object, e As EventArgs) Handles Button16.Click
-        Dim resultsFileName As String = Me.selectDMResults()
-        If resultsFileName Is Nothing Then Return
+        Dim resultsFileName As String = Me.GetDataminePath()
+        If String.IsNullOrEmpty(resultsFileName) Then Return
 
         Dim reader As DatamineResultsFileReader = New DatamineResultsFileReader(resultsFileName)
         Dim s As String

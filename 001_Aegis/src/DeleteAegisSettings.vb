@@ -4,6 +4,12 @@ Imports calmeZo.Aegis.UI
 
 Public Class DeleteAegisSettings
 
+    ''' <summary>Deletes the chosen kinds of the program's saved settings.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+    End Sub
+
     ''' <summary>
     ''' Runs whenever any of the four boxes changes, so OK is enabled only while at least one box is
     ''' ticked.

@@ -80,7 +80,7 @@ Public Class DetonatorByLegLengthAndDelayTable
 
             If perDetonatorHeader Is Nothing Then
                 Return Nothing
-            ElseIf perDetonatorHeader.ColumnValue = PerDetonatorByLegLengthAndDelayTableHeader.TableField.Total Then
+            ElseIf perDetonatorHeader.ColumnValue = PerDetonatorByLegLengthAndDelayTableHeader.TableField.Detonator Then
                 Return My.Resources.UI_Strings.str_Total
             ElseIf perDetonatorHeader.ColumnValue = PerDetonatorByLegLengthAndDelayTableHeader.TableField.DelayNumber Then
                 Return String.Empty
@@ -208,13 +208,13 @@ Public Class DetonatorByLegLengthAndDelayTable
         ' the project branch when rows are built.
         _context = CType([Enum].Parse(GetType(IReportItem.ItemContext), bw.ReadInt32().ToString), IReportItem.ItemContext)
 
-        ' Files of version 1 get the Total column switched to plain values rounded to 1 when
-        ' loaded.
+        ' Files of version 1 get the Count column (the totals) switched to plain values rounded to 1
+        ' when loaded.
         If version = 1 Then
             If _headers IsNot Nothing Then
                 For Each item As TableHeader In _headers
                     Dim header As PerDetonatorByLegLengthAndDelayTableHeader = TryCast(item, PerDetonatorByLegLengthAndDelayTableHeader)
-                    If header IsNot Nothing AndAlso header.ColumnValue = PerDetonatorByLegLengthAndDelayTableHeader.TableField.Total Then
+                    If header IsNot Nothing AndAlso header.ColumnValue = PerDetonatorByLegLengthAndDelayTableHeader.TableField.Count Then
                         header.UnitPostfix = TableHeader.PostfixOptions.Values
                         header.RoundTo = 1
                     End If

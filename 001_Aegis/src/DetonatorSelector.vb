@@ -47,7 +47,7 @@ Public Class DetonatorSelector
     Private Sub DoOnComboBoxDetonators_SelectedIndexChanged(sender As Object, e As EventArgs)
         ' OK stays disabled while the empty entry is selected, so pressing OK always means a
         ' detonator was chosen.
-        Me.btn_ok.Enabled = (Me.cbo_detonator.SelectedIndex <> Me.cbo_detonator.EmptyIndex)
+        Me.btn_ok.Enabled = (Not Me.cbo_detonator.isEmptyDetonatorSelected)
     End Sub
 
     ''' <summary>

@@ -26,12 +26,6 @@ Public Class DongleLicenseIssueForm
         End Get
     End Property
 
-    ''' <summary>The message tells why the dialog is shown.</summary>
-    Public Sub New(message As String)
-        InitializeComponent()
-        MessageLabel.Text = message
-    End Sub
-
 #Region "Form Events"
 
     Private Sub DongleLicenseIssueForm_Shown(sender As Object, e As EventArgs) Handles Me.Shown

@@ -31,6 +31,36 @@ Public Class DriftApproximationForm
     Private Const DRIFT_APPROXIMATION_ITERATIONS As String = "DRIFT_APPROXIMATION_ITERATIONS"
     Private Const DRIFT_APPROXIMATION_ENTIRE_MINE As String = "DRIFT_APPROXIMATION_ENTIRE_MINE"
 
+    ''' <summary>Approximates the drifts as a mesh (whole mine or around a mesh/path); the last parameters come back from the string map (OK saves them).</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        uiSynchronizationContext = SynchronizationContext.Current
+        Dim map = globalSettings.StringMap
+        Dim read = Function(key As String, fallback As Double) As Double
+                       Dim v As Double
+                       If map.ContainsKey(key) AndAlso Double.TryParse(map(key), NumberStyles.Float, CultureInfo.InvariantCulture, v) Then Return v
+                       Return fallback
+                   End Function
+        mMarginAbove = read(DRIFT_APPROXIMATION_ABOVE, 0.0)
+        mMarginBelow = read(DRIFT_APPROXIMATION_BELOW, 0.0)
+        mHorizontalMargin = read(DRIFT_APPROXIMATION_HORIZONTAL, 0.0)
+        mResolution = read(DRIFT_APPROXIMATION_RESOLUTION, 1.0)
+        mIterations = CInt(read(DRIFT_APPROXIMATION_ITERATIONS, 1))
+        mEntireMine = map.ContainsKey(DRIFT_APPROXIMATION_ENTIRE_MINE) AndAlso map(DRIFT_APPROXIMATION_ENTIRE_MINE) = Boolean.TrueString
+        aboveUnitNumericDisplayTextbox.DataBindings.Add("Value", Me, MARGIN_ABOVE_PROPERTY_IDENTIFIER, False, DataSourceUpdateMode.OnPropertyChanged)
+        belowUnitNumericDisplayTextbox.DataBindings.Add("Value", Me, MARGIN_BELOW_PROPERTY_IDENTIFIER, False, DataSourceUpdateMode.OnPropertyChanged)
+        horizontalUnitNumericDisplayTextbox.DataBindings.Add("Value", Me, HORIZONTAL_MARGIN_PROPERTY_IDENTIFIER, False, DataSourceUpdateMode.OnPropertyChanged)
+        resolutionUnitNumericDisplayTextbox.DataBindings.Add("Value", Me, RESOLUTION_PROPERTY_IDENTIFIER, False, DataSourceUpdateMode.OnPropertyChanged)
+        iterationsIntegerTextBox.DataBindings.Add(NameOf(iterationsIntegerTextBox.IntegerValue), Me, ITERATIONS_PROPERTY_IDENTIFIER, False, DataSourceUpdateMode.OnPropertyChanged)
+        meshSandComboControl.Meshes = New AegisMeshList(globalSettings.ActiveProject.CADMeshes.OfType(Of AegisMesh)())
+        polylineSandComboControl.Polylines = globalSettings.ActiveProject.CADPaths.OfType(Of AegisPath)().ToList()
+        entireMineRadioButton.Checked = mEntireMine
+        aroundObjectRadioButton.Checked = Not mEntireMine
+        AddHandler okButton.EnabledChanged, AddressOf okButton_EnabledChanged
+        AddHandler FormClosing, AddressOf DriftApproximationForm_FormClosing
+    End Sub
+
     ' Private members for Drift Approximation
     Public Const ENTIRE_MINE_PROPERTY_IDENTIFIER = "EntireMine"
     Private mEntireMine As Boolean

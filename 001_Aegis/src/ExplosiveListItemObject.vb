@@ -19,6 +19,11 @@ Public Class ExplosiveListItemObject
         EmptyExplosiveName = _EmptyExplosiveName
     End Sub
 
+    ''' <summary>The row of an explosive of the repository.</summary>
+    Public Sub New(explosive As UUBase.Common.Core.Explosive)
+        _explosive = explosive
+    End Sub
+
     ''' <summary>
     '''     Fired when a property on the Explosive changes
     ''' </summary>

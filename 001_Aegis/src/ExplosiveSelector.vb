@@ -67,7 +67,7 @@ Public Class ExplosiveSelector
 
     Private Sub EventHandler_cbo_explosive_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
 
-        Me.btn_ok.Enabled = (Me.cbo_explosive.SelectedIndex <> Me.cbo_explosive.EmptyIndex)
+        Me.btn_ok.Enabled = Not Me.cbo_explosive.isEmptyExplosiveSelected
 
     End Sub
 

@@ -110,6 +110,31 @@ Partial Public MustInherit Class ExportChargePointsBaseClass
     Protected _stream As Stream
     Public MustOverride Sub Export(isMetric As Boolean)
 
+    Protected Sub New()
+        _chargePoints = New List(Of ChargePointData)
+    End Sub
+
+    ''' <summary>
+    ''' The charge points of the item (a scenario, ring set or ring), gathered for a file name or a
+    ''' caller's stream: ring by ring, each hole's charges farthest from the collar first.
+    ''' </summary>
+    Protected Sub New(item As IExportable, fileName As String, Optional stream As Stream = Nothing)
+        Me.New()
+        _fileName = fileName
+        _stream = stream
+        If TypeOf item Is Scenario Then
+            GetChargePointsFromScenario(DirectCast(item, Scenario))
+        ElseIf TypeOf item Is RingSet Then
+            GetChargePointsFromRingSet(DirectCast(item, RingSet))
+        ElseIf TypeOf item Is RingEntity Then
+            GetChargePointsFromRingEntity(DirectCast(item, RingEntity))
+        ElseIf item IsNot Nothing Then
+            ' Any other exportable (a blast, a selection) gives its rings.
+            Dim rings = item.GetRings()
+            If rings IsNot Nothing Then rings.ForEach(Sub(re) GetChargePointsFromRingEntity(re))
+        End If
+    End Sub
+
     Private Sub GetChargePointsFromScenario(s As Scenario)
         If s Is Nothing Then
             Return
@@ -212,6 +237,23 @@ Partial Public MustInherit Class ExportChargePointsBaseClass
         Public ReadOnly Y As Double
         Public ReadOnly Z As Double
         Public ReadOnly ChargeDiameter As Double
+
+        ''' <summary>One vertex of a charge: the ids naming it, its place, and the charge's diameter (metres).</summary>
+        Public Sub New(project As String, scenario As String, ringSet As String, ring As String, hole As String,
+                       chargeIndex As Integer, vertexId As Integer, x As Double, y As Double, z As Double, chargeDiameter As Double)
+            Me.Project = project
+            Me.Scenario = scenario
+            Me.RingSet = ringSet
+            Me.Ring = ring
+            Me.Hole = hole
+            Me.ChargeIndex = chargeIndex
+            Me.VertexId = vertexId
+            Me.X = x
+            Me.Y = y
+            Me.Z = z
+            Me.ChargeDiameter = chargeDiameter
+        End Sub
+
         Public Sub WriteChargeDataToCsvStream(writer As StreamWriter, metric As Boolean, Optional delimiter As String = ";")
             Dim lengthConv = New LengthConverter(UUBase.Common.Math.Units.Length.Unit.Meters, UUBase.Common.Math.Units.Length.Unit.Feet)
             ' Imperial output converts coordinates from metres to feet, and metric output

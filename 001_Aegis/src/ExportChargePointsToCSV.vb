@@ -6,6 +6,10 @@ Public Class ExportChargePointsToCSV
 
     Private sv_delimiter As String = ","
 
+    Public Sub New(item As IExportable, fileName As String, Optional stream As Stream = Nothing)
+        MyBase.New(item, fileName, stream)
+    End Sub
+
     ''' <summary>
     ''' A caller-supplied stream takes precedence over the file name. With no charge points, or with
     ''' neither a stream nor a file name, nothing is written and no file is created.

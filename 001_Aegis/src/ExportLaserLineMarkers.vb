@@ -16,6 +16,58 @@ Partial Public MustInherit Class ExportLaserLineMarkersBaseClass
 
     Public MustOverride Sub Export(is_metric As Boolean)
 
+    ''' <summary>The length of a laser line across the drive (metres), as a plain ring marker's.</summary>
+    Protected Const LASER_LINE_LENGTH As Double = 10
+
+    ''' <summary>
+    ''' The item's rings, their markers and their laser lines. A laser line is the ring's marker (a
+    ''' line across the ring through its reference point) moved up by the vertical offset and,
+    ''' level, along the ring's normal by the horizontal offset; with dump correction it is moved
+    ''' further, level, to where the dumped ring plane lies at the pivot distance above the
+    ''' reference point. With flattening, all lines take the lowest elevation among them.
+    ''' </summary>
+    Protected Sub New(item As IExportable, file_name As String,
+                      laser_offset_horizontal As Double, laser_offset_vertical As Double, use_dump_correction As Boolean, ring_dump_pivot_distance As Double, flatten_elevations As Boolean)
+        _file_name = file_name
+        _rings = If(item?.GetRings(), New List(Of RingEntity))
+        _RingMarkers = New List(Of RingMarker)
+        _LaserLines = New List(Of RingLaserLineMarker)
+        For Each re In _rings
+            If re Is Nothing OrElse re.Ring Is Nothing Then Continue For
+            _RingMarkers.Add(New RingMarker(re))
+            Dim laser = CreateLaserLine(re, laser_offset_horizontal, laser_offset_vertical, use_dump_correction, ring_dump_pivot_distance)
+            If laser IsNot Nothing Then _LaserLines.Add(laser)
+        Next
+        If flatten_elevations Then
+            RingMarker.FlattenRingMarkerLineElevations(_LaserLines.Cast(Of RingMarker).ToList())
+        End If
+    End Sub
+
+    ''' <summary>The laser line of one ring (see the constructor); Nothing when the ring has no plane.</summary>
+    Public Shared Function CreateLaserLine(re As RingEntity, laser_offset_horizontal As Double, laser_offset_vertical As Double,
+                                           use_dump_correction As Boolean, ring_dump_pivot_distance As Double) As RingLaserLineMarker
+        If re Is Nothing OrElse re.Ring Is Nothing OrElse re.Ring.plane Is Nothing Then Return Nothing
+        Dim marker As New RingLaserLineMarker(re, LASER_LINE_LENGTH) With {.LaserOffset = laser_offset_horizontal}
+        Dim normal As Vector3 = re.Ring.plane.normal
+        ' The ring's normal laid level; a ring lying flat has none, and is only moved up.
+        Dim level As New Vector3(normal.x, normal.y, 0)
+        Dim shift As Vector3 = Vector3.Up * If(Double.IsNaN(laser_offset_vertical) OrElse Double.IsInfinity(laser_offset_vertical), 0, laser_offset_vertical)
+        If level.Length > 0.000001 Then
+            level = level.Normalize()
+            If Not (Double.IsNaN(laser_offset_horizontal) OrElse Double.IsInfinity(laser_offset_horizontal)) Then shift += level * laser_offset_horizontal
+            If use_dump_correction AndAlso Not (Double.IsNaN(ring_dump_pivot_distance) OrElse Double.IsInfinity(ring_dump_pivot_distance)) Then
+                ' The point of the ring plane at that height above the reference point, found along
+                ' the level normal: n·(h·up + s·level) = 0.
+                shift += level * (-ring_dump_pivot_distance * normal.dotProduct(Vector3.Up) / normal.dotProduct(level))
+            End If
+        End If
+        marker.MarkerCenter = marker.MarkerCenter + shift
+        If marker.MarkerLine IsNot Nothing Then
+            marker.MarkerLine = New PiecewiseLinearPath3(marker.MarkerLine.points.Select(Function(p) p + shift).ToList())
+        End If
+        Return marker
+    End Function
+
     ''' <summary>
     ''' Picks the writer from the file name's ending. The match is case-sensitive, and an
     ''' unmatched ending or a null item returns Nothing, so callers must check the result before
@@ -106,6 +158,14 @@ Partial Public Class ExportLaserLineMarkersToDXF
     Inherits ExportLaserLineMarkersBaseClass
 
     Private _use_unique_name As Boolean
+
+    ''' <summary>As the other writers; with use_unique_name the polylines carry no ring name.</summary>
+    Public Sub New(item As IExportable, file_name As String,
+                   laser_offset_horizontal As Double, laser_offset_vertical As Double, use_dump_correction As Boolean, ring_dump_pivot_distance As Double,
+                   use_unique_name As Boolean, flatten_elevations As Boolean)
+        MyBase.New(item, file_name, laser_offset_horizontal, laser_offset_vertical, use_dump_correction, ring_dump_pivot_distance, flatten_elevations)
+        _use_unique_name = use_unique_name
+    End Sub
 
     Public Overrides Sub Export(is_metric As Boolean)
 

@@ -23,12 +23,26 @@ Public Class ExportLaserLines
 
     Private _validfileextensions As ProjectConstants.SupportedExtensions
 
+    ''' <summary>
+    ''' The laser-line export of a ring set, its file named after the ring set; the offsets last
+    ''' kept with OK are restored. The file kinds offered default to Datamine, Surpac and DXF.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, ringSetId As String,
+                   Optional extensions As ProjectConstants.SupportedExtensions = ProjectConstants.SupportedExtensions.Datamine Or ProjectConstants.SupportedExtensions.Surpac Or ProjectConstants.SupportedExtensions.DXF)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _validfileextensions = extensions
+        SetUpControls(ringSetId)
+        AddHandler FormClosed, AddressOf ExportLaserLines_FormClosed
+        AddHandler MyBase.HelpButtonClicked, AddressOf ExportLaserLines_HelpRequest
+    End Sub
+
     Private Sub SetUpControls(FileName As String)
         ControlExtensions.Initialize(Me.dui_LaserOffsetHorizontal, New LengthConverter(1), 1, 3, ActiveProject.Metric, 3)
         ControlExtensions.Initialize(Me.dui_LaserOffsetVertical, New LengthConverter(1), 1, 3, ActiveProject.Metric, 3)
         ControlExtensions.Initialize(Me.dui_DumpRingPivotDistance, New LengthConverter(1), 1, 3, ActiveProject.Metric, 3)
 
-        m_ExportLaserLinesController = New ExportLaserLinesController(FileName)
+        m_ExportLaserLinesController = New ExportLaserLinesController() With {.DefaultFileNameBase = FileName}
         ' The bindings are created before the saved values are loaded. Those values are written to
         ' the controller, not to the controls, so the controls show them only through these
         ' bindings.

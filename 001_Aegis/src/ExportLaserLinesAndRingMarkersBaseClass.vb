@@ -12,6 +12,28 @@ Public MustInherit Class ExportLaserLinesAndRingMarkersBaseClass
   Protected _LaserLines As List(Of RingLaserLineMarker)
   Protected _file_name As String
 
+  ''' <summary>
+  ''' The item's rings, their markers and their laser lines, made as the laser-line export makes
+  ''' them (ExportLaserLineMarkersBaseClass.CreateLaserLine); with flattening, all laser lines take
+  ''' the lowest elevation among them.
+  ''' </summary>
+  Protected Sub New(item As IExportable, file_name As String,
+                    laser_offset_horizontal As Double, laser_offset_vertical As Double, use_dump_correction As Boolean, ring_dump_pivot_distance As Double, flatten_elevations As Boolean)
+    _file_name = file_name
+    _rings = If(item?.GetRings(), New List(Of RingEntity))
+    _RingMarkers = New List(Of RingMarker)
+    _LaserLines = New List(Of RingLaserLineMarker)
+    For Each re In _rings
+      If re Is Nothing OrElse re.Ring Is Nothing Then Continue For
+      _RingMarkers.Add(New RingMarker(re))
+      Dim laser = ExportLaserLineMarkersBaseClass.CreateLaserLine(re, laser_offset_horizontal, laser_offset_vertical, use_dump_correction, ring_dump_pivot_distance)
+      If laser IsNot Nothing Then _LaserLines.Add(laser)
+    Next
+    If flatten_elevations Then
+      RingMarker.FlattenRingMarkerLineElevations(_LaserLines.Cast(Of RingMarker).ToList())
+    End If
+  End Sub
+
   Public MustOverride Sub Export(is_metric As Boolean)
 
   ''' <summary>

@@ -11,6 +11,11 @@ Public Class ExportRingMarkersToCSV
 
     Private _file_name As String
 
+    Public Sub New(item As IExportable, file_name As String)
+        MyBase.New(item)
+        _file_name = file_name
+    End Sub
+
     ''' <summary>
     ''' With no markers nothing is written and no file is created. Output always goes to _file_name,
     ''' because this exporter takes no stream.

@@ -11,6 +11,14 @@ Public Class ExportRingMarkersToDXF
     Private IsCreate3dDXF As Boolean
 
     Dim _FileName As String
+
+    ''' <summary>create3dDXF puts every marker line on one "3D" layer (3-D polylines in DXF viewers).</summary>
+    Public Sub New(item As IExportable, file_name As String, create3dDXF As Boolean)
+        MyBase.New(item)
+        _FileName = file_name
+        IsCreate3dDXF = create3dDXF
+    End Sub
+
     Public Overrides Sub Export(ByVal is_metric As Boolean)
 
         Dim polys As List(Of Polyline)

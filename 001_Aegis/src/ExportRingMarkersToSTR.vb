@@ -12,6 +12,12 @@ Public Class ExportRingMarkersToSTR
     Inherits ExportRingMarkersBaseClass
     Private Const ringMarkerLayerName As String = "RING MARKER"
     Dim _FileName As String
+
+    Public Sub New(item As IExportable, file_name As String)
+        MyBase.New(item)
+        _FileName = file_name
+    End Sub
+
     Public Overrides Sub Export(ByVal is_metric As Boolean)
         Dim _Document As SurpacStringDocument = CreateRingMarkersDocument(_RingMarkers, is_metric)
 

@@ -31,6 +31,25 @@ Partial Public MustInherit Class ExportRingPointsBaseClass
     Protected _file_name As String
 
     ''' <summary>
+    ''' The item's rings, their markers and their laser lines (laser_offset along the ring's
+    ''' level normal, as the laser-line export makes them), also grouped by stope name.
+    ''' </summary>
+    Protected Sub New(item As IExportable, laser_offset As Double, file_name As String)
+        _file_name = file_name
+        _rings = If(item?.GetRings(), New List(Of RingEntity))
+        _RingMarkers = New List(Of RingMarker)
+        _LaserLines = New List(Of RingLaserLineMarker)
+        For Each re In _rings
+            If re Is Nothing OrElse re.Ring Is Nothing Then Continue For
+            _RingMarkers.Add(New RingMarker(re))
+            Dim laser = ExportLaserLineMarkersBaseClass.CreateLaserLine(re, laser_offset, 0, False, 0)
+            If laser IsNot Nothing Then _LaserLines.Add(laser)
+        Next
+        _Stopes_RingMarkers = ConvertListToDictionary(_RingMarkers)
+        _Stopes_LaserLines = ConvertListToDictionary(_LaserLines)
+    End Sub
+
+    ''' <summary>
     ''' Writes the gathered rings, markers and laser lines to _file_name, in metric or imperial
     ''' units as is_metric selects.
     ''' </summary>

@@ -15,6 +15,20 @@ Public Class ExtrudeStopeAlongReferenceLine2
     Private _referenceLine As CADLinearPath
     Private _blankReferenceLineComboBoxItem As DevComponents.DotNetBar.ButtonItem
 
+    ''' <summary>The extrude tool of the main window: the viewport's camera is kept to give it back at the end.</summary>
+    Public Sub New(globalSettings As GlobalSettings, viewport As CADViewportControl, stateManager As StateManager)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _viewport = viewport
+        _camera = viewport.Camera
+        _stateManager = stateManager
+        initializeReferenceLineComboBoxItems()
+        enableContent(_referenceLine IsNot Nothing)
+        AddHandler Load, AddressOf ExtrudeStopeAlongReferenceLine2_Load
+        AddHandler FormClosing, AddressOf ExtrudeStopeAlongReferenceLine2_FormClosed
+        AddHandler VisibleChanged, AddressOf ExtrudeStopeAlongReferenceLine2_Close
+    End Sub
+
     ''' <summary>
     ''' Each regeneration adds a new mesh, so the previous one must be removed first or every edit
     ''' leaves another copy in the project.

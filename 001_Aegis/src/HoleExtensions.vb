@@ -256,5 +256,53 @@ Public Module HoleExtensions
                                          If(re.UsePivotingRegionAsDrift, re.PivotingRegion.PlacementBoundary(re.getPlane()).GetSegments, Nothing))
   End Function
 
+  ''' <summary>
+  ''' The hole's charges reloaded (or, with automatic reload off, only its primers re-primed) as
+  ''' the project's automatic behaviour settings say; without a project both are done, as
+  ''' RingEntity.HolesManuallyChanged assumes for a detached ring.
+  ''' </summary>
+  <Extension()>
+  Public Sub ConditionalReload(hole As UUBase.Common.Core.Hole, ringSet As RingSet, re As RingEntity)
+    If hole Is Nothing OrElse ringSet Is Nothing OrElse re Is Nothing OrElse re.Ring Is Nothing Then Return
+    Dim autoReload = True
+    Dim autoRePrime = True
+    Dim behaviour = ringSet.Scenario?.Project?.DisplaySettings?.AutomaticBehaviorSettings
+    If behaviour IsNot Nothing Then
+      autoReload = behaviour.AutoReloadHoles
+      autoRePrime = behaviour.AutoRePrimeCharges
+    End If
+    If autoReload Then
+      re.Reload({hole}, ringSet.LoadingModule, ringSet.PrimingModule)
+    ElseIf autoRePrime Then
+      re.RePrime({hole}, ringSet.PrimingModule, True)
+    End If
+  End Sub
+
+  ''' <summary>
+  ''' The hole's backsight point: where the hole's line, carried on back past the collar, meets
+  ''' the drive outline (the pivoting region's band laid onto the ring plane) on the far side,
+  ''' the mark the rig sights along to set the boom. Nothing when the ring has no pivoting region
+  ''' or the line leaves the outline nowhere behind the collar.
+  ''' </summary>
+  <Extension()>
+  Public Function GetBacksightPoint(hole As UUBase.Common.Core.Hole, re As RingEntity) As UUBase.Common.Math.Geometry.Point3
+    If hole Is Nothing OrElse re Is Nothing OrElse re.PivotingRegion Is Nothing OrElse hole.Collar Is Nothing OrElse hole.Toe Is Nothing Then Return Nothing
+    Dim plane = re.getPlane()
+    If plane Is Nothing Then Return Nothing
+    Dim collar = plane.project(hole.Collar)
+    Dim toe = plane.project(hole.Toe)
+    If UUBase.Common.Math.Geometry.Point3.distanceBetween(collar, toe) <= 0.0001 Then Return Nothing
+    Dim outline = re.PivotingRegion.PlacementBoundary(plane)
+    If outline Is Nothing Then Return Nothing
+    Const TOLERANCE As Double = 0.0001
+    Const MIN_DISTANCE As Double = 0.001
+    ' The line runs from the collar away from the toe, so its components behind the collar are positive.
+    Dim line As New UUBase.Common.Math.Geometry.Line(collar, (collar - toe).norm)
+    Dim crossings = UUBase.Common.Math.Geometry.LineSegment.getPositiveComponents(line, outline.GetSegments(), True, TOLERANCE)
+    Dim beyond = crossings.Where(Function(t) t > MIN_DISTANCE).ToList()
+    If beyond.Count = 0 Then Return Nothing
+    Return line.getPointAt(beyond.First())
+  End Function
+
 End Module
 End Namespace

@@ -26,7 +26,7 @@ Public Class HoleGridControl
     ''' Length
     Private LengthColumn As GridColumnDoubleWithUnits
     ''' Rod count
-    Private RodCountColumn As GridColumnDouble
+    Private RodCountColumn As CalteNor.GridColumnDoubleText
     ''' Rotation at collar
     Private RotationColumn As GridColumnAngle
     ''' Apparent rotation
@@ -195,7 +195,7 @@ Public Class HoleGridControl
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill}
 
         ' Rod count has no unit converter, so unit settings never apply to it.
-        RodCountColumn = New GridColumnDouble(calmeZo.GlobalResources.Localizable.Common.str_Rod_Count_Compact) With {
+        RodCountColumn = New CalteNor.GridColumnDoubleText(calmeZo.GlobalResources.Localizable.Common.str_Rod_Count_Compact) With {
             .DisplayTrailingZeros = True,
             .DataPropertyName = "",
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill}

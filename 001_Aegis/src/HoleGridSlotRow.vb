@@ -205,7 +205,7 @@ Partial Public Class HoleGridSlotRow
         UpdateStatus(GetStatus(AssociatedSlot))
 
         ' Pivot offset is computed from the ring entity, not from the slot.
-        UpdateHorizontalPivotOffset(If(AssociatedSlot Is Nothing, Double.NaN, RingEntityCalculations.CalculateSlotHorizontalPivotOffset(AssociatedRingEntity)))
+        UpdateHorizontalPivotOffset(If(AssociatedSlot Is Nothing, Double.NaN, CalculateSlotHorizontalPivotOffset(AssociatedRingEntity)))
         UpdatePrimerCount(AssociatedSlot.PrimerCount())
         UpdateChargeCount(AssociatedSlot.ChargeCount())
         UpdateExplosiveWeight(AssociatedSlot.CalculateMassOfExplosives())
@@ -224,5 +224,17 @@ Partial Public Class HoleGridSlotRow
 
 #End Region
 
+
+    ''' <summary>
+    ''' The slot's centre-line origin across the pivoting region: its x in the pivot plane's XZ frame,
+    ''' the offset SlotFactory.NewSlotAtHorizontalOffset (and so the grid's edit) sets. NaN without a
+    ''' slot or pivoting region.
+    ''' </summary>
+    Private Shared Function CalculateSlotHorizontalPivotOffset(re As RingEntity) As Double
+        If re Is Nothing OrElse re.Ring Is Nothing OrElse re.Ring.Slot Is Nothing OrElse re.PivotingRegion Is Nothing Then Return Double.NaN
+        Dim origin = re.Ring.Slot.Coordinates?.origin
+        If origin Is Nothing Then Return Double.NaN
+        Return origin.transform(re.PivotingRegion.PivotPlane.getXZTransform).x
+    End Function
 
 End Class

@@ -91,7 +91,7 @@ Partial Public Class HoleLayoutControl
     Private Sub ygx(ByVal a As Point)
         Dim val As VectorF = VectorF.FromDifferenceOf(_renderer.screenTo2DModel(a.X, a.Y), _start)
         Dim point3 As Point3 = _startWorld + _renderer.Model2DToWorld(val)
-        Dim point4 As Point3 = _selectedCharge.Hole.Polyline.GetPointOnPolyline(point3)
+        Dim point4 As Point3 = _selectedCharge.Hole.Polyline.getProjectedPointOf(point3)
         Dim num As Double = _selectedCharge.Hole.Polyline.getProjectionComponent(point4)
         Dim num2 As Double = 0
         ' If the requested collar is invalid, the returned alternative is used instead. NaN means
@@ -106,7 +106,7 @@ Partial Public Class HoleLayoutControl
     Private Sub ygy(ByVal a As Point)
         Dim val As VectorF = VectorF.FromDifferenceOf(_renderer.screenTo2DModel(a.X, a.Y), _start)
         Dim point3 As Point3 = _startWorld + _renderer.Model2DToWorld(val)
-        Dim point4 As Point3 = _selectedCharge.Hole.Polyline.GetPointOnPolyline(point3)
+        Dim point4 As Point3 = _selectedCharge.Hole.Polyline.getProjectedPointOf(point3)
         Dim num As Double = _selectedCharge.Hole.Polyline.getProjectionComponent(point4)
         Dim num2 As Double = 0
         ' Same fallback rule as for the collar: a NaN alternative leaves the toe unchanged.
@@ -121,7 +121,7 @@ Partial Public Class HoleLayoutControl
         If _startWorld Is Nothing OrElse _holePoint Is Nothing OrElse _holePoint.Charge Is Nothing OrElse _holePoint.Charge.Hole Is Nothing Then Return
         Dim val As VectorF = VectorF.FromDifferenceOf(_renderer.screenTo2DModel(a.X, a.Y), _start)
         Dim point3 As Point3 = _startWorld + _renderer.Model2DToWorld(val)
-        Dim point4 As Point3 = _holePoint.Charge.chargePolyline.GetPointOnPolyline(point3)
+        Dim point4 As Point3 = _holePoint.Charge.chargePolyline.getProjectedPointOf(point3)
         ' Position is counted back from the end of the charge polyline. For example, a length of
         ' 10 and a projection of 3 give 7. It is then clamped to 0..charge length.
         Dim num As Double = _holePoint.Charge.chargePolyline.Length - _holePoint.Charge.chargePolyline.getProjectionComponent(point4)

@@ -344,6 +344,7 @@ Partial Public Class HoleLayoutControl
 
                 .SurveyedHoleColor = _surveyedHoleColor
                 .SurveyedHoleLineStyle = _surveyedHoleLineStyle
+                .ReflectView = _flipped
                 .SurveyedHoleScale = _surveyedHoleScale
 
                 .ShowLightTableHoles = ShowLightTableHoles

@@ -182,4 +182,33 @@ Public Class HoleOverlayOptions
     Private Sub LineStyleNUD_ValueChanged(sender As Object, e As EventArgs) Handles LineStyleNUD.ValueChanged
         SetClrValues()
     End Sub
+
+    ''' <summary>
+    ''' Edits the theme's planned-hole overlay settings (shown or not, line width, colour, dash).
+    ''' Changes go to the theme at once; Cancel puts back the settings found at opening.
+    ''' settingsKey names the overlay's colour setting of the caller; the theme holds them all.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, settingsKey As String, title As String)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        Text = title
+        Dim current As HoleOverlaySettings = _global.Theme.PlannedHoleOverlaySettings
+        _Settings = current.Clone()
+        _showOverlay = Not current.ShowHoleOverlay
+        ShowOverlay = current.ShowHoleOverlay
+        HoleWidth = current.OverlayLineStyle.Thickness
+        HoleColor = current.OverlayLineStyle.Color
+        HoleLineStyle = current.OverlayLineStyle.DashStyle
+        AddHandler PropertyChanged, AddressOf ApplyToTheme
+    End Sub
+
+    Private Sub ApplyToTheme(sender As Object, e As PropertyChangedEventArgs)
+        Dim settings As HoleOverlaySettings = _global.Theme.PlannedHoleOverlaySettings
+        If e.PropertyName = PI_SHOW_OVERLAY Then
+            settings.ShowHoleOverlay = ShowOverlay
+        ElseIf e.PropertyName = PI_HOLEWIDTH OrElse e.PropertyName = PI_HOLECOLOR OrElse e.PropertyName = PI_HOLELINESTYLE Then
+            settings.OverlayLineStyle = New UUBase.Common.ObjectStyles.LineStyle2(HoleColor, HoleWidth, HoleLineStyle)
+        End If
+    End Sub
+
 End Class

@@ -81,6 +81,32 @@ Partial Public Class HyperbolicChartOptionsForm
     Private Property DoubleLogNonHyperbolicChartDataFitting As DoubleLogChartControl
 
     ''' <summary>
+    ''' The options of the hyperbola chart and of the double-log chart. The page of activeChart (one of the
+    ''' two) opens first. Edits go to the charts at once; any close but OK puts the saved settings back.
+    ''' </summary>
+    Public Sub New(hyperbolaChart As HyperbolaChart, doubleLogChart As DoubleLogChartControl, activeChart As Object)
+        MyBase.New()
+        InitializeComponent()
+        Me.HyperbolicChart = hyperbolaChart
+        Me.DoubleLogNonHyperbolicChartDataFitting = doubleLogChart
+        a_double_log_chart = doubleLogChart
+        SaveChartSamples()
+        SetupDataBindings()
+        Dim baseOrProject = Function(baseUnits As Boolean) If(baseUnits, UUBase.Common.Math.UnitEnumerations.GeneralUnitType.BaseUnits, UUBase.Common.Math.UnitEnumerations.GeneralUnitType.Project)
+        cbo_units.Initialize(GetType(UUBase.Common.Math.UnitEnumerations.GeneralUnitType), baseOrProject(hyperbolaChart.DisplayBaseUnits))
+        cbo_reflection_chart_units.Initialize(GetType(UUBase.Common.Math.UnitEnumerations.GeneralUnitType), baseOrProject(doubleLogChart.DisplayBaseUnits))
+        cbo_y_axis_number_format.SelectedIndex = If(doubleLogChart.UseAxisCommaFormatting, 1, 0)
+        AddHandler cbo_units.SelectedIndexChanged, AddressOf selected_units_changed_only_legend
+        AddHandler cbo_reflection_chart_units.SelectedIndexChanged, AddressOf selected_units_changed_reflection
+        AddHandler cbo_y_axis_number_format.SelectedIndexChanged, AddressOf SelectedNumberFormatChanged
+        AddHandler btn_ok.Click, AddressOf HyperboicChartOptionsForm_OK_Button_Click
+        AddHandler btn_cancel.Click, AddressOf HypserbolicChartOptionsForm_Cancel_Button_Click
+        AddHandler HelpButtonClicked, AddressOf help_button_click
+        AddHandler VisibleChanged, AddressOf OnVisibleChanged
+        AdvTree1.SelectedNode = If(TypeOf activeChart Is DoubleLogChartControl, node_reflection_general, node_hyperbolic_general)
+    End Sub
+
+    ''' <summary>
     ''' Each control is bound with DataSourceUpdateMode.OnPropertyChanged, so every change in the
     ''' dialog is written to the chart at once rather than on OK. This is why SaveChartSamples has
     ''' to take its snapshot before the user can edit anything: the chart holds no other copy of the

@@ -2,6 +2,14 @@ Partial Public Class IconSettingsSection
 
     Private _mapping_settings As IconMappingSettings
 
+    ''' <summary>The explosive icons of a report: which icon each explosive is drawn with.</summary>
+    Public Sub New(global_settings As GlobalSettings, settings As IconMappingSettings)
+        MyBase.New(global_settings, settings)
+        InitializeComponent()
+        _mapping_settings = settings
+        InitMappingGUI()
+    End Sub
+
     Private Sub InitMappingGUI()
 
         ' Handlers are detached before loading the grid, so that SetupMappings and SetupIcons

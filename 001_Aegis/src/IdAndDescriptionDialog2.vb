@@ -7,6 +7,16 @@ Public Class IdAndDescriptionDialog2
 
     Private _databindingController As RecursiveDataBindingController
 
+    ''' <summary>A dialog asking for a name (Id) and a description under the title given.</summary>
+    Public Sub New(title As String)
+        InitializeComponent()
+        Me.Text = title
+        ' The two text boxes edit Id and Description.
+        _databindingController = New RecursiveDataBindingController(Me)
+        _databindingController.add(idStromaTextbox, "Text", ID_PROPERTY_IDENTIFIER)
+        _databindingController.add(descriptionStromaTextbox, "Text", DESCRIPTION_PROPERTY_IDENTIFIER)
+    End Sub
+
 
     Public Const ID_PROPERTY_IDENTIFIER As String = "Id"
     Private _id As String

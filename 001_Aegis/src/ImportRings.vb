@@ -308,7 +308,7 @@ Public Class ImportRings
         If filePath.EndsWith(ProjectConstants.Mesh_DatamineFileExtension) Then
 
             'Set Ring Reader to read Imperial Distances and convert to Metric when the file is not metric
-            Dim rd As New UU_IO.Datamine.Readers.DatamineRingReader(filePath, If(isMetric, Nothing, New UUBase.Common.Math.Units.LengthConverter(UUBase.Common.Math.Units.Length.Unit.Foot, UUBase.Common.Math.Units.Length.Unit.Meter)))
+            Dim rd As New UU_IO.Datamine.Readers.DatamineRingReader(filePath, If(isMetric, Nothing, New UUBase.Common.Math.Units.LengthConverter(UUBase.Common.Math.Units.Length.Unit.Meter, UUBase.Common.Math.Units.Length.Unit.Foot)))
 
             rd.Read()
             output = rd.Rings
@@ -316,7 +316,7 @@ Public Class ImportRings
         ElseIf filePath.EndsWith("csv", StringComparison.InvariantCultureIgnoreCase) Then
 
             'Set Ring Reader to read Imperial Distances and convert to Metric when the file is not metric
-            Dim rd As New UU_IO.Datamine.Readers.CSVRingReader(filePath, If(isMetric, Nothing, New UUBase.Common.Math.Units.LengthConverter(UUBase.Common.Math.Units.Length.Unit.Foot, UUBase.Common.Math.Units.Length.Unit.Meter)))
+            Dim rd As New UU_IO.Datamine.Readers.CSVRingReader(filePath, If(isMetric, Nothing, New UUBase.Common.Math.Units.LengthConverter(UUBase.Common.Math.Units.Length.Unit.Meter, UUBase.Common.Math.Units.Length.Unit.Foot)))
 
             rd.Read()
             output = rd.Rings

@@ -4,6 +4,11 @@ Public Class ImportRingsErrorForm
     ''' name as a string.
     ''' </summary>
     Private Class ht
+        Public Sub New(lineNumber As Integer, message As String)
+            mLineNumber = lineNumber
+            mMessage = message
+        End Sub
+
         Public Const PI_LINE_NUMBER = "LineNumber"
         Public ReadOnly Property LineNumber() As Integer
             Get

@@ -17,6 +17,13 @@ Public Class ImportScenario
 
 
 
+    ''' <summary>Scenarios of another project file brought into the settings' active project.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        AddHandler MyBase.HelpButtonClicked, AddressOf ImportScenario_HelpButtonClicked
+    End Sub
+
     Private mFileLoc As String
 
     Dim mProject As Project

@@ -17,6 +17,14 @@ Public Class InactiveComparisonMeshNode
     ''' Only changes to ID, Color and Visible redraw the node. Changes to any other mesh
     ''' property leave the node text and icon as they were.
     ''' </summary>
+    ''' <summary>The read-only node of a mesh kept out of a comparison.</summary>
+    Public Sub New(mesh As AegisMesh, project As Project)
+        MyBase.New()
+        _mesh = mesh
+        _project = project
+        If _mesh IsNot Nothing Then AddHandler _mesh.PropertyChanged, AddressOf MeshChanged
+    End Sub
+
     Private Sub MeshChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs)
         If e.PropertyName = NameOf(AegisMesh.ID) Or e.PropertyName = NameOf(AegisMesh.Color) Or e.PropertyName = NameOf(AegisMesh.Visible) Then
             MyBase.Update()
@@ -173,7 +181,7 @@ Public Class InactiveComparisonMeshNode
 
     Public Overrides ReadOnly Property Status As ProjectTree.NodeClass.AbstractProjectTreeNode.StatusTypes
         Get
-            Return StatusTypes.NoStatus
+            Return StatusTypes.OkStatus
         End Get
     End Property
 

@@ -86,7 +86,7 @@ Partial Class LegendForm
         Me.legendGrid2.isProjectMetric = True
         Me.legendGrid2.LicenseKey = "YOUR-DOTNETBAR-LICENSE-KEY"
         Me.legendGrid2.Name = "legendGrid2"
-        Me.legendGrid2.Units = CalteNor.AwesomeGridEnumerations.GridUnits.Project
+        Me.legendGrid2.Units = CalteNor.AwesomeGridEnumerations.GridUnits.Metric
         '
         'Cancel_Button
         '

@@ -2,6 +2,15 @@ Partial Public Class LongSectionViewItemDisplaySettingsForm
 
     Private _ViewItemDisplaySettings As LongSectionViewItemDisplaySettings
 
+    ''' <summary>The options of a report's long section view: its display settings page.</summary>
+    Public Sub New(global_settings As GlobalSettings, settings As LongSectionViewItemDisplaySettings)
+        MyBase.New(global_settings)
+        InitializeComponent()
+        _ViewItemDisplaySettings = settings
+        _subSections.Add(New LongSectionViewItemDisplaySettingsSection(global_settings, settings))
+        AddControls()
+    End Sub
+
     Private Sub OnButtonSaveToDefaultsClicked(sender As System.Object, e As System.EventArgs) Handles btn_save_to_defaults.Click
 
         If _global Is Nothing Then

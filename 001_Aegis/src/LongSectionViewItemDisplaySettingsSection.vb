@@ -2,6 +2,13 @@ Partial Public Class LongSectionViewItemDisplaySettingsSection
 
     Private _ViewItemDisplaySettings As LongSectionViewItemDisplaySettings
 
+    Public Sub New(global_settings As GlobalSettings, settings As LongSectionViewItemDisplaySettings)
+        MyBase.New(global_settings, settings)
+        InitializeComponent()
+        _ViewItemDisplaySettings = settings
+        LinkNodes()
+    End Sub
+
     Private Sub LinkNodes()
         ' Only the root node gets a Tag, and it holds the single overlays tab.
         node_parent.Tag = tab_overlays

@@ -212,7 +212,7 @@ Partial Public Class Main
 
         ' Runs after all the Adjust calls so the status control and license state reflect the
         ' final control states. A null License is passed through as is.
-        licenseStatusControl.UpdateCurrentLicense(myu?.License)
+        AnalyzerOptions.UpdateCurrentLicense(myu?.License)
         RefreshLicenseState()
 
         ' Set the read only or edit enabled states for all action bars.
@@ -425,6 +425,99 @@ Partial Public Class Main
         Logger.Debug("Create Polygons Map Section.")
     End Sub
 
+
+    ''' <summary>
+    ''' The view commands that change the project's saved views follow only the lock flag.
+    ''' </summary>
+    Private Sub AdjustViewOperationsBasedOnUserPrivileges(toggle As Boolean)
+
+        Logger.Debug("AdjustViewOperationsBasedOnUserPrivileges {toggle}", toggle)
+        CustomViewSaveButton.Enabled = Not toggle
+        Logger.Debug("View operations updated.")
+    End Sub
+
+    ''' <summary>
+    ''' The export commands follow only the lock flag.
+    ''' </summary>
+    Private Sub AdjustExportOperationsBasedOnUserPrivileges(toggle As Boolean)
+
+        Logger.Debug("AdjustExportOperationsBasedOnUserPrivileges {toggle}", toggle)
+        ExportWireframesButton.Enabled = Not toggle
+        exportRingSetToIREDESButton.Enabled = Not toggle
+        Logger.Debug("Export operations updated.")
+    End Sub
+
+    ''' <summary>
+    ''' The print commands follow only the lock flag.
+    ''' </summary>
+    Private Sub AdjustPlotOperationsBasedOnUserPrivileges(toggle As Boolean)
+
+        Logger.Debug("AdjustPlotOperationsBasedOnUserPrivileges {toggle}", toggle)
+        PrintButton.Enabled = Not toggle
+        PrintPreviewMenuItem.Enabled = Not toggle
+        Logger.Debug("Plot operations updated.")
+    End Sub
+
+    ''' <summary>
+    ''' The analyzer ribbon's options follow the licence now held. It reads the licence only; it
+    ''' locks and unlocks nothing.
+    ''' </summary>
+    Private Sub RefreshLicenseState()
+        AnalyzerOptions.UpdateCurrentLicense(myu?.License)
+    End Sub
+
 #End Region ' Disabling MEDE Methods
 
+#Region " Vulcan "
+
+    ''' <summary>
+    ''' Whether a folder is a Vulcan install the API can be loaded from: the folder exists and
+    ''' holds the install's bin folder. It says nothing about a licence.
+    ''' </summary>
+    Private Function CheckPathforViewer(folder As String) As Boolean
+        Return Not String.IsNullOrEmpty(folder) AndAlso
+            Directory.Exists(folder) AndAlso
+            Directory.Exists(System.IO.Path.Combine(folder, Aegis.VulcanBin.Constants.VULCAN_BIN_FOLDER))
+    End Function
+
+#End Region ' Vulcan
+
+#Region " Edit permissions of the design, void and ore managers "
+
+    ''' <summary>Whether a manager of the design, void or ore tools lets its items be edited.</summary>
+    Private NotInheritable Class EditPermission
+        Public Property AllowEdit As Boolean
+    End Class
+
+    Private ReadOnly mq_surface_manager As New EditPermission()
+    Private ReadOnly mq_Workbook_Manager As New EditPermission()
+    Private ReadOnly mq_Layer_manager As New EditPermission()
+    Private ReadOnly mq_ThreeD_Void_Manager As New EditPermission()
+    Private ReadOnly mq_void_model_Manager As New EditPermission()
+    Private ReadOnly mq_ThreeD_Ore_Manager As New EditPermission()
+    Private ReadOnly mq_Ore_model_Manager As New EditPermission()
+
+#End Region
+
 End Class
+
+Namespace VulcanBin
+
+    ''' <summary>The names the Vulcan API setup reads: where Vulcan is installed, and its bin folder.</summary>
+    Public NotInheritable Class Constants
+
+        Private Sub New()
+        End Sub
+
+        ''' <summary>The user's environment variable that keeps the Vulcan install folder.</summary>
+        Public Const MILAREX_VULCAN_ENVIRONMENT_KEY As String = "MILAREX_VULCAN"
+
+        ''' <summary>The process's environment variable that the Vulcan API starts from.</summary>
+        Public Const MILAREX_VULCAN_STARTUP_KEY As String = "MILAREX_VULCAN_STARTUP"
+
+        ''' <summary>The folder of a Vulcan install that holds its binaries.</summary>
+        Public Const VULCAN_BIN_FOLDER As String = "bin"
+
+    End Class
+
+End Namespace

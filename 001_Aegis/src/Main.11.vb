@@ -144,7 +144,7 @@ Partial Public Class Main
     Private Sub AegisLicensingManager_UpdateComplete()
         ' Invoke runs the handler on the thread that owns this form and waits for it. Handlers can
         ' then touch controls whatever thread raises the licensing event.
-        Me.Invoke(New MethodInvoker(AddressOf OnLicenseManagerUpdateComplete))
+        Me.Invoke(New MethodInvoker(AddressOf OnLicenseChanged))
     End Sub
 
     Private Sub AegisLicensingManager_BeginReservationRenewal(sender As Object, e As EventArgs)
@@ -152,7 +152,7 @@ Partial Public Class Main
     End Sub
 
     Private Sub AegisLicensingManager_ReservationRenewalSucceeded(sender As Object, e As EventArgs)
-        Me.Invoke(New MethodInvoker(AddressOf OnReservationRenewalSucceeded))
+        Me.Invoke(New MethodInvoker(AddressOf OnLicenseChanged))
     End Sub
 
     Private Sub AegisLicensingManager_FormClosed(sender As Object, e As EventArgs)
@@ -188,7 +188,7 @@ Partial Public Class Main
             Logger.Debug("Globals.IsDebug = False")
             ' The flag is cleared before the refresh, so one request leads to one refresh.
             pendingLicenseRefresh = False
-            RefreshLicensedFeatures(True, False)
+            RefreshLicense()
         End If
         Logger.Debug("Claimed Aegis license")
     End Sub
@@ -207,20 +207,20 @@ Partial Public Class Main
 
     Protected Overridable Sub OnGlobalSettingsPropertyChanged(sender As Object, e As PropertyChangedEventArgs)
         Dim propertyname As String = e.PropertyName
-        ' Only a change to Common.UsingPropertyName is handled. Every other property change
+        ' Only a change to the settings' License is handled. Every other property change
         ' returns here without marshalling to the form's thread.
-        If propertyname <> Common.UsingPropertyName Then
+        If propertyname <> Global.Aegis.GlobalSettings.PI_LICENSE Then
             Return
         End If
 
         Logger.Debug("Is this using licensing?")
         Logger.Debug("Properties.Settings.UseLicensing", myu?.License)
-        Me.Invoke(New MethodInvoker(AddressOf OnGlobalUsingPropertyChanged))
+        Me.Invoke(New MethodInvoker(AddressOf OnLicenseChanged))
         Logger.Debug("exit")
     End Sub
 
     Private Sub AegisLicensingManager_UsersConcurrentGroupLimitReached(sender As Object, e As SimpleMessageEventArgs)
-        Me.Invoke(Sub() OnConcurrentGroupLimitReached(e))
+        Me.Invoke(Sub() DisplayLicenseErrorMessage(sender, e))
     End Sub
 
     Private Sub AegisLicensingManager_LicenseRevoked(sender As Object, e As EventArgs)
@@ -266,12 +266,69 @@ Partial Public Class Main
             Return
         End If
 
-        AegisTryClaimNewLicense()
+        AegisClaimNewLicense()
     End Sub
 
     Private Sub btn_connection_diagnostics_form_Click(sender As Object, e As EventArgs) Handles btn_connection_diagnostics_form.Click
         ShowConnectionDiagnosisForm()
     End Sub
+
+#End Region
+
+#Region " Licence state "
+
+    Private claimedLicense As UUBase.Licensing.Entities.AegisLicense
+    Private pendingLicenseRefresh As Boolean
+    Private genRetry As Boolean = True
+
+    ''' <summary>The licence held changed (renewed, updated, or set in the settings): the display follows it.</summary>
+    Private Sub OnLicenseChanged()
+        RefreshLicenseState()
+    End Sub
+
+    Private Sub OnBeginReservationRenewal()
+        Logger.Debug("Renewing the licence reservation.")
+    End Sub
+
+    ''' <summary>The licensing settings may have changed in the diagnosis form.</summary>
+    Private Sub OnMyConnectionDiagnosisFormClosed()
+        _connectionDiagnosisForm = Nothing
+        RefreshLicenseState()
+    End Sub
+
+    ''' <summary>The reservation could not be renewed: the licence is lost, the window locks.</summary>
+    Private Sub OnReservationRenewalFailed(args As ClientServerLicenseManager.CheckInFailedEventArgs)
+        Logger.Warning("Licence reservation renewal failed: {failure}", args?.TypeOfFailure)
+        UpdateLicenseStatus(False, True)
+    End Sub
+
+    ''' <summary>
+    ''' Asks the licensing server for the licence it grants. A licence it grants is kept and marks a
+    ''' refresh pending (AutomaticallyClaimLicense then refreshes); a refusal leaves none.
+    ''' </summary>
+    Private Async Sub AegisClaimNewLicense()
+        Try
+            claimedLicense = Await AegisLicenseManager.ClientServerLicenseManager.GetCurrentAegisLicense()
+        Catch ex As Exception
+            Logger.Error(ex, "No licence could be claimed.")
+            claimedLicense = Nothing
+        End Try
+        pendingLicenseRefresh = claimedLicense IsNot Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Without a licence the window locks; with refresh the licensing display follows. It never
+    ''' unlocks: unlocking is ConfigAndUnlockLicensedApplicationAsync's, on a licence held.
+    ''' </summary>
+    Private Sub UpdateLicenseStatus(licensed As Boolean, refresh As Boolean)
+        If Not licensed Then AegisLicense_BlockPrivileges(True)
+        If refresh Then RefreshLicenseState()
+    End Sub
+
+    Private Function OnMyGlobalTimerTick() As Task
+        RefreshLicenseState()
+        Return Task.CompletedTask
+    End Function
 
 #End Region
 

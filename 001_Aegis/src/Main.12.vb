@@ -517,4 +517,39 @@ Partial Public Class Main
         myp = Nothing
 
     End Sub
+#Region " Licence notices and analyzer tools "
+
+    ''' <summary>The dongle dialog is shown: it comes above the start's splash.</summary>
+    Private Sub m_DongleMessageFormLoaded(sender As Object, e As EventArgs)
+        If Global.ad.Main.Main5 IsNot Nothing Then Global.ad.Main.Main5.TopMost = False
+        TryCast(sender, Form)?.Activate()
+    End Sub
+
+    ''' <summary>The field commands follow the analyzer licence's Fields option.</summary>
+    Private Sub m_ApplyCustomFields(enabled As Boolean)
+        btn_mesh_field.Enabled = enabled
+        btn_create_field.Enabled = enabled
+        btn_delete_field.Enabled = enabled
+    End Sub
+
+    ''' <summary>No ribbon command stands for auto fit: the state is only logged.</summary>
+    Private Sub m_ApplyAutoFit(enabled As Boolean)
+        Logger.Debug("Auto fit enabled: {enabled}", enabled)
+    End Sub
+
+    ''' <summary>No ribbon command stands for simulation cases: the state is only logged.</summary>
+    Private Sub m_ApplySimulationCase(enabled As Boolean)
+        Logger.Debug("Simulation case enabled: {enabled}", enabled)
+    End Sub
+
+    ''' <summary>
+    ''' Without a licence nothing can expire: the notices of expiring licences are taken down. They
+    ''' are shown by OnLicenseExpiryWarning when the licence manager warns.
+    ''' </summary>
+    Private Sub mys_ShowOrHideNotificationOfExpiringLicences()
+        If myu?.License Is Nothing Then NotificationManager.ClearAllNotifications()
+    End Sub
+
+#End Region
+
 End Class

@@ -483,7 +483,7 @@ Partial Public Class Main
         Using g As Graphics = Me.CreateGraphics()
             For Each rs As RingSet In Me.myRingSets
                 Dim item As New DevComponents.Editors.ComboItem(rs.ID.Replace("", ""))
-                item.Image = Me.ProjectTreeControl.RingSetContainerNode.getIcon(ProjectTree.NodeClass.AbstractProjectTreeNode.StatusTypes.NoStatus, True)
+                item.Image = Me.ProjectTreeControl.RingSetContainerNode.getIcon(ProjectTree.NodeClass.AbstractProjectTreeNode.StatusTypes.OkStatus, True)
                 Dim size As SizeF = g.MeasureString(rs.ID, Me.ringSetComboBox.ComboBoxEx.Font)
                 ' The icon may be Nothing, so its width counts as 0. The padding and grow-only
                 ' rule match UpdateRingCombo.

@@ -100,7 +100,7 @@ Partial Public Class Main
         isOnLockedLevel = Not myu Is Nothing AndAlso Not myu.ReadOnlyMode
 
         If TypeOf e.Node Is ProjectNode Then
-            reportMenuItem = mxv.BuildMenuItem(CType(e.Menu, PopupItem).PopupFont, My.Resources.UI_Strings.str_Add_Report, My.Resources.report_open_add_16x16.GetMenuImage(isOnLockedLevel), CType(e.Node, ProjectNode).Project)
+            reportMenuItem = mxv.BuildMenuItem(CType(e.Menu, ButtonItem).PopupFont, My.Resources.UI_Strings.str_Add_Report, My.Resources.report_open_add_16x16.GetMenuImage(isOnLockedLevel), CType(e.Node, ProjectNode).Project)
             reportMenuItem.Enabled = isOnLockedLevel
             e.Menu.SubItems.Add(reportMenuItem)
             e.Node.Expanded = True
@@ -125,7 +125,7 @@ Partial Public Class Main
 
                     If ring.Ring.Slot Is Nothing Then
 
-                        slotAdditionMenu = Me.mxz.BuildMenuItemInContextMenu(CType(e.Menu, PopupItem).PopupFont, _
+                        slotAdditionMenu = Me.mxz.BuildMenuItemInContextMenu(CType(e.Menu, ButtonItem).PopupFont, _
                                                                              My.Resources.UI_Strings.str_Add_Slot, _
                                                                              My.Resources.slot_pattern_add_16x16.GetMenuImage(isOnLockedLevel), _
                                                                              ring, _
@@ -172,7 +172,7 @@ Partial Public Class Main
             End If
 
         ElseIf TypeOf e.Node Is BlockModelNode Then
-            parent = mya.BuildMenuItem(CType(e.Menu, PopupItem).PopupFont, My.Resources.UI_Strings.str_Legend, BitmapExtensions.GetMenuImage(Nothing, isOnLockedLevel), Nothing)
+            parent = mya.BuildMenuItem(CType(e.Menu, ButtonItem).PopupFont, My.Resources.UI_Strings.str_Legend, BitmapExtensions.GetMenuImage(Nothing, isOnLockedLevel), Nothing)
             parent.Enabled = isOnLockedLevel
             e.Menu.SubItems.Add(parent)
 
@@ -210,9 +210,8 @@ Partial Public Class Main
         Private ReadOnly _Owner As Main
 
         Friend Sub Field_Click(ByVal sender As Object, ByVal e As EventArgs)
-            ' Switches the presentation to block display before choosing which field to show.
-            _Owner.ProjectTreeControl.ActivePresentationGraphic = ProjectTree.PresentationGraphicTypes.Block
-            _Owner.ProjectTreeControl.DisplayedIntersectorIndex = _Index
+            ' The block model shows the chosen field (the menu checks the entry by the same setting).
+            _Owner.myu.ActiveProject.BlockModelDisplayParameters.BlockModelField = _Index
         End Sub
     End Class
 

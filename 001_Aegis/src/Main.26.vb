@@ -192,7 +192,7 @@ Partial Public Class Main
                 AegisLicenseManager.DatamineLicenseManager.LockDatamineAnalyzerLicense(Nothing)
             End If
 
-            updateJustAnalyzeLicenseRibbon()
+            RefreshLicenseState()
         End If
 
         Logger.Debug("loaded license information into controls")

@@ -280,7 +280,7 @@ Partial Public Class Main
 
     Private Sub FormShown()
         Logger.Debug("working on initialising licensing")
-        InitialiseLicensing()
+        ApplicationIsReady()
         Logger.Debug("checking in licensed features")
         ' Licensing must be initialised before features are checked in; read-only mode is passed
         ' on to the check-in.
@@ -292,18 +292,18 @@ Partial Public Class Main
         Logger.Debug("subscribing to license event handlers")
         ' Handlers are attached before monitoring starts, so events raised by monitoring reach
         ' them.
-        AddHandler AegisLicenseManager.ClientServerLicenseManager.LicenseRenewFailed, AddressOf LicenseRenewFailedHandler
-        AddHandler AegisLicenseManager.ClientServerLicenseManager.CheckInComplete, AddressOf CheckInCompleteHandler
-        AddHandler AegisLicenseManager.ClientServerLicenseManager.AutomaticLicenseRenewFailed, AddressOf AutomaticLicenseRenewFailedHandler
-        AddHandler AegisLicenseManager.ClientServerLicenseManager.LicenseExpiryWarningEvent, AddressOf LicenseExpiryWarningHandler
-        AddHandler AegisLicenseManager.ClientServerLicenseManager.CheckInFailed, AddressOf CheckInFailedHandler
+        AddHandler AegisLicenseManager.ClientServerLicenseManager.LicenseRenewFailed, AddressOf AegisLicensingManager_LicenseRevoked
+        AddHandler AegisLicenseManager.ClientServerLicenseManager.CheckInComplete, AddressOf OnCheckInComplete
+        AddHandler AegisLicenseManager.ClientServerLicenseManager.AutomaticLicenseRenewFailed, AddressOf AegisLicensingManager_LicenseRevoked
+        AddHandler AegisLicenseManager.ClientServerLicenseManager.LicenseExpiryWarningEvent, AddressOf OnLicenseExpiryWarning
+        AddHandler AegisLicenseManager.ClientServerLicenseManager.CheckInFailed, AddressOf AegisLicensingManager_StartReservationRenewalFailed
         Logger.Debug("completed subscribing to license event handlers")
-        StartLicenseRequestMonitoring()
+        AegisLicenseManager.ClientServerLicenseManager.StartMonitoringLicenses()
         Logger.Debug("")
     End Sub
     Private Sub MainFormClosing()
         Logger.Debug("checking out licensed features using cloud services")
-        SolutionControlCheckOutHandler()
+        AegisLicenseManager.ApplicationClosing()
         Logger.Debug("unsubscribing license event handlers")
     End Sub
     Private Sub MainFormLoad1()
@@ -317,13 +317,13 @@ Partial Public Class Main
         designerLicense = _settings?.License?.CurrentDesignerLicense
 
         If designerLicense IsNot Nothing AndAlso _settings.License.CurrentDesignerLicense.Basic Then
-            ApplyDesignerLicense()
+            ConfigAndUnlockLicensedApplicationAsync()
         End If
 
         Logger.Debug("")
         InitialiseMainForm()
         Logger.Debug("")
-        RegisterPluginPanels()
+        ApplyDefaultDockManagerLayout()
 
     End Sub
 
@@ -335,17 +335,33 @@ Partial Public Class Main
 
     Private Sub LicenseActionRequested()
         Logger.Debug("")
-        ProcessLicenseAction()
+        CompleteLicenseManagerSetup(True, True)
     End Sub
 
     Private Sub RefreshLicenseDisplay()
-        UpdateLicenseDisplay()
+        RefreshLicenseState()
     End Sub
 
 
     Private Sub MainFormClosed()
-        DisposeResources()
+        AegisLicenseManager.ClientServerLicenseManager.DisposeResources()
     End Sub
 
+
+    ''' <summary>In read-only mode the licence is checked in (given back); otherwise nothing is done.</summary>
+    Private Async Sub CheckInHandler(readOnlyMode As Boolean)
+        If readOnlyMode Then Await AegisLicenseManager.ClientServerLicenseManager.CheckInAegisLicense(True)
+    End Sub
+
+    Private Sub InitialiseMainForm()
+        InitializeMenus()
+        InitializeBackstageView()
+        InitializeViewCombobox()
+    End Sub
+
+    ''' <summary>The user checks out: the licence is checked in (given back).</summary>
+    Private Async Sub CheckUserOut()
+        Await AegisLicenseManager.ClientServerLicenseManager.CheckInAegisLicense(True)
+    End Sub
 
 End Class

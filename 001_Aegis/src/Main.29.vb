@@ -26,7 +26,7 @@ Partial Public Class Main
         ' With a licence already loaded, validation is skipped and only the version labels are
         ' refreshed.
         If GlobalSettings?.License IsNot Nothing Then
-            setVersionInfoToLabels()
+            changemaintxt()
         Else
             Await AegisLicenseManager.ValidateLicenseState()
         End If
@@ -43,6 +43,15 @@ Partial Public Class Main
         ' True selects editable mode; the read-only button passes False.
         Await Me.Btn_read_only_ClickAsync(True)
         Logger.Debug(My.Resources.uu20157281520c27)
+    End Sub
+
+    ''' <summary>Set while the modules wait for the licence check before the main panel is shown.</summary>
+    Private m_ModuleLoadPending As Boolean
+
+    ''' <summary>The main window is shown or hidden, and brought to the front when asked.</summary>
+    Private Sub ShowMainPanel(visible As Boolean, activate As Boolean)
+        Me.Visible = visible
+        If visible AndAlso activate Then Me.Activate()
     End Sub
 
 End Class

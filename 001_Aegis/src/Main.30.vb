@@ -105,4 +105,22 @@ Partial Public Class Main
 			End Sub)
 	End Sub
 
+	''' <summary>Set while the licence is checked in for the switch to read-only mode.</summary>
+	Private _ProjectCheckedOutMainForm As Boolean
+
+	''' <summary>The open project closes without a save prompt (the switch asked before) and a new one takes its place.</summary>
+	Private Sub CloseProjectUI()
+		If StateManager IsNot Nothing Then StateManager.CloseParentForm(StateManager.getActiveMDIChildForm)
+		myu.ActiveProject = myu.CreateDefaultProject()
+		CadViewport.Invalidate()
+	End Sub
+
+	''' <summary>The landing page lists the projects to open; without reload an open landing page stays.</summary>
+	Private Sub LoadProjects(reload As Boolean)
+		If Not reload AndAlso myp IsNot Nothing AndAlso Not myp.IsDisposed Then Return
+		myp = New LandingForm3(myu)
+		AddHandler myp.FormClosed, AddressOf mys_closed
+		Me.ShowChildForm(myp)
+	End Sub
+
 End Class

@@ -29,7 +29,7 @@ Partial Public Class Main
         bin = Await LicensingService.Client.IsAnalyzerAvailableAsync()
         ' False when no licence or settings are loaded, or when they start read-only; both buttons
         ' then stay disabled.
-        canEdit = _license?.LicenseSettings IsNot Nothing AndAlso Not _license.LicenseSettings.ReadOnlyModeOnStartup
+        canEdit = myu?.LicenseSettings IsNot Nothing AndAlso Not myu.LicenseSettings.ReadOnlyModeOnStartup
         Me.btn_borrow_analyzer.Enabled = Not bin AndAlso canEdit
         Me.btn_return_analyzer.Enabled = bin AndAlso canEdit
         If bin Then

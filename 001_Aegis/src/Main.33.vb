@@ -63,9 +63,9 @@ Partial Public Class Main
                     myu.ActiveProject.Save()
                 Catch ex As UnauthorizedAccessException
                     Dim btn = ShowAccessDeniedDialog(ex)
-                    ' Cancel or Ignore keeps the app open. Any other button continues the exit
+                    ' Cancel or Close keeps the app open. Any other button continues the exit
                     ' without a saved project.
-                    If btn = ButtonPressed.Cancel OrElse btn = ButtonPressed.Ignore Then
+                    If btn = ButtonPressed.Cancel OrElse btn = ButtonPressed.Close Then
                         Return
                     End If
                 End Try
@@ -87,8 +87,8 @@ Partial Public Class Main
 
     Private Async Function ValidateLicenseAsync() As Task
         Logger.Debug(My.Resources.UI_Strings.str_Validating_license)
-        If ParentWindow IsNot Nothing Then
-            ParentWindow.StatusMessage = My.Resources.UI_Strings.str_Checking_License_Status
+        If Global.ad.Main.Main5 IsNot Nothing Then
+            Global.ad.Main.Main5.StatusMessage = My.Resources.UI_Strings.str_Checking_License_Status
         End If
 
         Logger.Debug(My.Resources.UI_Strings.str_Disabling_all_Aegis_components_by_default)
@@ -123,9 +123,28 @@ Partial Public Class Main
         Logger.Debug(My.Resources.UI_Strings.str_Setting_automatic_renewal_date_in_the_future)
 
         ' The enabled state is recomputed from the newly set licence.
-        SetAegisEnableStatus()
+        Await ConfigAndUnlockLicensedApplicationAsync()
 
         Logger.Debug(My.Resources.UI_Strings.str_Client_has_successfully_refreshed_the_license_from_the_server)
+    End Sub
+
+    ''' <summary>
+    ''' The project could not be saved for want of access: the user chooses to exit without saving
+    ''' (No) or to stay (Cancel).
+    ''' </summary>
+    Private Function ShowAccessDeniedDialog(ex As UnauthorizedAccessException) As ButtonPressed
+        Dim exitAction = Function() New calmeZo.UI.Controls.Dialogs.CustomActionResult(ButtonPressed.No)
+        Dim cancelAction = Function() New calmeZo.UI.Controls.Dialogs.CustomActionResult(ButtonPressed.Cancel)
+        Dim buttons As New List(Of calmeZo.UI.Controls.Buttons.CustomButtonDefinition) From {
+            New calmeZo.UI.Controls.Buttons.CustomButtonDefinition(My.Resources.UI_Strings.str_Exit, exitAction),
+            New calmeZo.UI.Controls.Buttons.CustomButtonDefinition(My.Resources.UI_Strings.str_Cancel, cancelAction)}
+        Logger.Error(ex, "The project could not be saved.")
+        Return calmeZo.UI.Controls.Dialogs.CustomMessageBox.Show(Me, My.Resources.UI_Strings.str_Error, ex.Message, MessageType.Warning, buttons, cancelAction, Nothing, buttons(1), True, FormStartPosition.CenterParent).Result
+    End Function
+
+    ''' <summary>The licence was checked in: the licence manager's monitoring and resources end before the window closes.</summary>
+    Private Sub FinalizeExit()
+        Licensing.Managers.AegisLicenseManager.ClientServerLicenseManager.DisposeResources()
     End Sub
 
 End Class

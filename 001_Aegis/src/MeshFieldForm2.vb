@@ -253,6 +253,43 @@ Public Class MeshFieldForm2
         AddHandler FormClosing, AddressOf MeshFieldWindowFormClosing
     End Sub
 
+    ''' <summary>
+    ''' Ties the form to the blast's field before the first solve: the colour scale and white slider
+    ''' from the field's white value (its maximum when none is set), volume and tonnage cleared, and
+    ''' the isovalue to start from: the one last accepted with OK (kept in the global string map),
+    ''' else the field's white value, else the middle of the field's range above its boundary
+    ''' maximum; a start value is always above that maximum (the IsoValue setter refuses others).
+    ''' </summary>
+    Private Shared Sub AttachBlast(form As MeshFieldForm2, blast As Blast)
+        If form._invalidMeshes Is Nothing Then form._invalidMeshes = New List(Of AegisMesh)
+        form._volume = Double.NaN
+        form._tonnage = Double.NaN
+        form._isoValue = Double.NaN
+        form.volumeUnitNumericDisplayTextbox.Value = Double.NaN
+        form.tonnageUnitNumericDisplayTextbox.Value = Double.NaN
+        If blast Is Nothing OrElse blast.Field Is Nothing Then Return
+        Dim field = blast.Field
+
+        form.HeatMapScale1.MinValue = 0
+        form.ScalarWhite = If(field.WhiteValue > 0, field.WhiteValue, field.MaxValue)
+
+        Dim lowest As Double = field.MaxBoundaryValue
+        Dim highest As Double = field.MaxValue
+        Dim start As Double = Double.NaN
+        Dim saved As String = Nothing
+        Dim parsed As Double
+        If form._global IsNot Nothing AndAlso form._global.StringMap.TryGetValue(IsoValueStateId, saved) AndAlso
+           Double.TryParse(saved, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, parsed) AndAlso
+           parsed > lowest AndAlso parsed <= highest Then
+            start = parsed
+        ElseIf field.WhiteValue > lowest AndAlso field.WhiteValue <= highest Then
+            start = field.WhiteValue
+        ElseIf highest > lowest Then
+            start = (lowest + highest) / 2
+        End If
+        form.IsoValue = start
+    End Sub
+
     Private Sub MeshFieldWindow_Load(sender As Object, e As EventArgs)
         ' AttachBlast runs even for an empty blast. Only the viewport enabling and the solve are
         ' skipped, and _formLoaded stays False so CalculateIsoValue does nothing.

@@ -20,6 +20,14 @@ Public Class MeshNode
     EXPORT_COMMAND = My.Resources.UI_Strings.str_Export
   End Sub
 
+  ''' <summary>The tree node of a mesh of the project (project may be Nothing: the node is then read-only).</summary>
+  Public Sub New(mesh As AegisMesh, project As Project)
+    MyBase.New()
+    _mesh = mesh
+    _project = project
+    If _mesh IsNot Nothing Then AddHandler _mesh.PropertyChanged, AddressOf project_PropertyChanged
+  End Sub
+
   Private ReadOnly Property AllowEdit As Boolean
     Get
       ' Editing is off when there is no project or no settings, not only in read-only mode.
@@ -186,7 +194,7 @@ Public Class MeshNode
 
   Public Overrides ReadOnly Property Status As ProjectTree.NodeClass.AbstractProjectTreeNode.StatusTypes
     Get
-      Return StatusTypes.NoStatus
+      Return StatusTypes.OkStatus
     End Get
   End Property
 

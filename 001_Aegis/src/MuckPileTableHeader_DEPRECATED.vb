@@ -12,7 +12,7 @@ Public Class MuckPileTableHeader_DEPRECATED
         ''' The editor only offers MuckPileTableLine1 as a new item type.
         ''' </summary>
         Protected Overrides Function CreateNewItemTypes() As Type()
-            Return New Type() {GetType(MuckPileTableLine1)}
+            Return New Type() {GetType(MuckPileTableHeader_DEPRECATED)}
         End Function
 
     End Class

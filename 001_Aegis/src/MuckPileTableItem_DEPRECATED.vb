@@ -91,7 +91,7 @@ Public Class MuckPileTableItem_DEPRECATED
     End Sub
 
     Public Overrides Sub ReadFromStream(inputStream As IO.Stream)
-        ReadFromStreamAndReadHeaders(inputStream, GetType(IREDES.xsdTableHeader))
+        ReadFromStreamAndReadHeaders(inputStream, GetType(MuckPileTableHeader_DEPRECATED))
 
         Dim reader As New System.IO.BinaryReader(inputStream)
         Dim version As Integer = reader.ReadInt32()

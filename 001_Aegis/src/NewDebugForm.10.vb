@@ -126,7 +126,7 @@ Partial Public Class NewDebugForm
             chargeExplosive = qmw.Explosives.Items().First()
         End If
 
-        Dim fileName = Common.UserPrompts.OpenFileDialogPrompt(Me, My.Resources.UI_Strings.str_Import_Drift_File, OpenDirInTextboxControl,
+        Dim fileName = Common.UserPrompts.OpenFileDialogPrompt(Me, My.Resources.UI_Strings.str_Import_Drift_File, "Tab-delimited text (*.txt;*.tsv)|*.txt;*.tsv|All files (*.*)|*.*",
                                                            String.Empty)
 
         ' A cancelled dialog gives no existing path, so the import stops here.
@@ -363,5 +363,25 @@ Partial Public Class NewDebugForm
 
         Return buttons
     End Function
+
+    ''' <summary>
+    ''' One row of the charge import file: the hole it charges, the charge from X to Y along the
+    ''' hole (Z as read), and the explosive's name.
+    ''' </summary>
+    Private Class mo
+        Public ReadOnly Property Hole As String
+        Public ReadOnly Property ChargeFrom As Double
+        Public ReadOnly Property ChargeTo As Double
+        Public ReadOnly Property Z As Double
+        Public ReadOnly Property Explosive As String
+
+        Public Sub New(hole As String, x As Double, y As Double, z As Double, explosive As String)
+            Me.Hole = hole
+            ChargeFrom = x
+            ChargeTo = y
+            Me.Z = z
+            Me.Explosive = explosive
+        End Sub
+    End Class
 
 End Class

@@ -321,12 +321,12 @@ Partial Class NewDebugForm
             Directory.Delete(tempPath, True)
         End If
 
-        ' The object initializer sets FlatFileRepository before CreateBackup runs.
+        ' The object initializer sets FlatFileRepository before Backup runs.
         Dim backup As New BackupSettings(_global) With {
             .FlatFileRepository = _compressedFlatFileRepositoryService
         }
 
-        backup.CreateBackup(tempPath, objectName)
+        backup.Backup(tempPath, objectName)
 
         'Need to display the saved settings file location in the expected way...
         UUBase.Common.files.Paths.OpenFilePathInExplorer(objectName)

@@ -50,7 +50,7 @@ Partial Public Class NewDebugForm
                 Exit For
             End If
         Next
-        Me.qmv.CADMeshes.Add(re)
+        Me.m_viewport.CADMeshes.Add(re)
 
         Dim dir As String = k.agb.awqd(40068)
         Dim tdoc As New UU_IO.DXF.DXFDocument
@@ -69,8 +69,8 @@ Partial Public Class NewDebugForm
                 End If
                 ' Each outline adds both its start and end, so a shared joint between consecutive
                 ' outlines appears twice in the point list.
-                tpl.Add(New UU_IO.DXF.Geometry.Point3D(r.TunnelOutLines(i).StartPoint, ""))
-                tpl.Add(New UU_IO.DXF.Geometry.Point3D(r.TunnelOutLines(i).EndPoint, ""))
+                tpl.Add(New UU_IO.DXF.Geometry.Point3D(r.TunnelOutLines(i).StartPoint.x, r.TunnelOutLines(i).StartPoint.y, r.TunnelOutLines(i).StartPoint.z, ""))
+                tpl.Add(New UU_IO.DXF.Geometry.Point3D(r.TunnelOutLines(i).EndPoint.x, r.TunnelOutLines(i).EndPoint.y, r.TunnelOutLines(i).EndPoint.z, ""))
             Next
             ' The outline chain must close: the first start point and the last end point may
             ' differ by at most 1e-7. Otherwise the export stops here, after earlier rings' files
@@ -225,7 +225,7 @@ Partial Public Class NewDebugForm
     Private Sub qst(ByVal sender As Object, ByVal e As EventArgs)
         Me.qtz(sender)
         Me.panel_preview.Controls.Clear()
-        Dim frm As New GridDisplaySettingsForm(_global, _global.ActiveProject.ActiveScenario.ActiveRingSet.DisplaySettings.PlanViewDisplaySettings.GridDisplaySettings, False, True)
+        Dim frm As New OriginGridSettingsForm(_global, _global.ActiveProject.ActiveScenario.ActiveRingSet.DisplaySettings.PlanViewDisplaySettings.GridDisplaySettings)
         Me.qty(frm)
     End Sub
 

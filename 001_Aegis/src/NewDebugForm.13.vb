@@ -62,9 +62,9 @@ Partial Public Class NewDebugForm
         panel_preview.Controls.Clear()
         ' The image is copied to the clipboard before the save prompt, so the copy holds even if
         ' saving is cancelled.
-        qmv.RasterToClipboard()
+        m_viewport.RasterToClipboard()
 
-        qmv.SaveRaster()
+        m_viewport.SaveRaster()
 
     End Sub
 

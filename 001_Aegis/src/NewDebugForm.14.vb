@@ -458,6 +458,22 @@ RETRY:
         End If
     End Sub
 
+    ''' <summary>
+    ''' Writes what the licence object reports: system state, designer and analyzer licences, and its
+    ''' last error. Like the tests above, it needs the licence object first.
+    ''' </summary>
+    Private Sub buttonLicenseTestLicenseDetails_Click(sender As Object, e As EventArgs)
+        If _license Is Nothing Then
+            output("No license object: LicenseDetails")
+            Return
+        End If
+
+        output(String.Format("System valid: {0}", _license.IsSystemValid()))
+        output(String.Format("Designer license available: {0}", _license.IsValidDesignerLicenseAvailable()))
+        output(String.Format("Analyzer license available: {0}", _license.IsValidAnalyzerLicenseAvailable()))
+        output(String.Format("Error message: {0}", _license.ErrorMessage))
+    End Sub
+
     Private Sub buttonLicenseTestAnalyzerLicense_Click(sender As Object, e As EventArgs)
         ' The same rule as the designer test applies here: a licence object is needed first.
         If _license Is Nothing Then

@@ -60,7 +60,7 @@ Partial Public Class NewDebugForm
 
         ' The handler is attached before either branch, so docked and standalone forms both report
         ' closing through qup.
-        If AutoDockForms Then
+        If m_autoDockForms Then
             ' A Form must stop being top-level before it can be added to another control's
             ' Controls collection. Otherwise Add throws ArgumentException.
             form.TopLevel = False
@@ -379,5 +379,60 @@ Partial Public Class NewDebugForm
         Me.Close()
     End Sub
 
+
+#Region "Handlers of the tools above"
+
+    ''' <summary>A form shown in the preview panel that closes leaves the panel.</summary>
+    Private Sub qup(sender As Object, e As FormClosingEventArgs)
+        Dim form As Form = TryCast(sender, Form)
+        If form IsNot Nothing AndAlso panel_preview.Controls.Contains(form) Then
+            panel_preview.Controls.Remove(form)
+        End If
+    End Sub
+
+    ''' <summary>The licence check worker's progress, written to the output pane.</summary>
+    Private Sub quv(sender As Object, e As ProgressChangedEventArgs)
+        output(e.ProgressPercentage.ToString(Globalization.CultureInfo.InvariantCulture) & " %")
+    End Sub
+
+    ''' <summary>
+    ''' The licence check worker ended: its error or result is written out, and the next click
+    ''' starts a new worker (qtx only cancels while one exists).
+    ''' </summary>
+    Private Sub quw(sender As Object, e As RunWorkerCompletedEventArgs)
+        qnm = Nothing
+        If e.Error IsNot Nothing Then
+            output(e.Error.Message)
+        ElseIf Not e.Cancelled Then
+            output(Convert.ToString(e.Result, Globalization.CultureInfo.InvariantCulture))
+        End If
+    End Sub
+
+    ''' <summary>The message box test's "open location" button: the box stays open.</summary>
+    Private Function qux() As CustomActionResult
+        Return New CustomActionResult(False)
+    End Function
+
+    ''' <summary>The message box test's "save as" button: the box closes with SaveAs.</summary>
+    Private Function quy() As CustomActionResult
+        Return New CustomActionResult(True, ButtonPressed.SaveAs)
+    End Function
+
+    ''' <summary>The message box test's default action: the box closes.</summary>
+    Private Function qye() As CustomActionResult
+        Return New CustomActionResult(True)
+    End Function
+
+    ''' <summary>The verifier test's OK button: the box closes with Ok.</summary>
+    Private Function qyf() As CustomActionResult
+        Return New CustomActionResult(True, ButtonPressed.Ok)
+    End Function
+
+    ''' <summary>The verifier test's Cancel button: the box closes with Cancel.</summary>
+    Private Function qyg() As CustomActionResult
+        Return New CustomActionResult(True, ButtonPressed.Cancel)
+    End Function
+
+#End Region
 
 End Class

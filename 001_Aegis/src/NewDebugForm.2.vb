@@ -13,26 +13,6 @@ Partial Public Class NewDebugForm
     Private _backfaceGrayButtonItem As ButtonItem
     Private _drawSurfaceButtonItem As ButtonItem
 
-    ''' <summary>
-    ''' The debugging window of the main form (its Debug button): the tools work on the program's
-    ''' settings, its state manager, viewport and repository. The group headers are written in bold
-    ''' (top level) and italic (nested), and the tool buttons are built into the debug panel.
-    ''' </summary>
-    Public Sub New(globalSettings As GlobalSettings, stateManager As StateManager, cadViewport As CADViewportControl, repository As UUBase.Data.Core.Files.CompressedFlatFileRepositoryService)
-        MyBase.New(globalSettings)
-        InitializeComponent()
-        _stateManager = stateManager
-        _cadViewport = cadViewport
-        viewport = cadViewport
-        m_repositoryService = repository
-        _compressedFlatFileRepositoryService = repository
-        qms = New Font(Font, FontStyle.Bold)
-        qmt = New Font(Font, FontStyle.Italic)
-        qnn = New Dictionary(Of String, List(Of BaseItem))
-        buildDebugMenu()
-        quh()
-    End Sub
-
     Public Property AutoDockForms As Boolean
         Get
             Return _autoDockForms

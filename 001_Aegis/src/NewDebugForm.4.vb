@@ -25,7 +25,7 @@ Partial Public Class NewDebugForm
         ' Get a face
         SelectMeshState.getInstance.SelectionSet.Clear()
         SelectMeshState.getInstance.Message = My.Resources.Aegis_ComboboxAction_PreviewModel
-        sm.enterState(SelectMeshState.getInstance())
+        sm.BeginState(SelectMeshState.getInstance())
 
         AddHandler sm.StateEnded, AddressOf selectMeshToPreview_EndState
         viewport.Enabled = True
@@ -76,7 +76,7 @@ Partial Public Class NewDebugForm
         SelectMeshState.getInstance.SelectionSet.Clear()
         SelectMeshState.getInstance.Message = My.Resources.Aegis_ComboboxAction_VoxelizeModel
         SelectMeshState.getInstance.DesiredNumberOfMeshes = 1
-        sm.enterState(SelectMeshState.getInstance())
+        sm.BeginState(SelectMeshState.getInstance())
 
         AddHandler sm.StateEnded, AddressOf selectMeshToVoxelize_EndState
         viewport.Enabled = True

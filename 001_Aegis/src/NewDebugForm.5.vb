@@ -223,8 +223,8 @@ Partial Public Class NewDebugForm
                                <id><%= rings.ID %></id>
                                <%= From _data In rings.RingEntities
                                    Select If(masterArticulationRandomGradation,
-                                             GetRandomizedArticulationPoint(_data.Id, _data.Center, _r),
-                                             GetArticulationPoint(_data.Id, _data.Center, _r)) %>
+                                             GetRandomizedArticulationPoint(_data.Id, _data.ReferencePoint, _r),
+                                             GetArticulationPoint(_data.Id, _data.ReferencePoint, _r)) %>
                            </points>
                        </root>
 

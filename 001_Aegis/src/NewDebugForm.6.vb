@@ -41,6 +41,13 @@ Partial Public Class NewDebugForm
         End Select
     End Sub
 
+    ' The DXF tools' dialog texts, filter (formatted with a second mesh extension) and the
+    ' string-map key of the folder the block file was last picked from.
+    Private Const KEY_CHOOSE_FILE_TO_PREVIEW As String = "Choose a file to preview"
+    Private Const KEY_CHOOSE_BLOCK_DATA As String = "Choose the block data file"
+    Private Const KEY_DXF_FILES_FILTER As String = "Drawing files (*.dxf;*{0})|*.dxf;*{0}"
+    Private Const KEY_USER_MASTER_DEFINE_BLOCK_DXF_FOLDER As String = "UserMasterDefineBlockDxfFolder"
+
     Private Function SelectDXFFile() As String
         ' The filter is built by formatting the mesh file extension into KEY_DXF_FILES_FILTER.
         Return Common.UserPrompts.OpenFileDialogPrompt(Me,

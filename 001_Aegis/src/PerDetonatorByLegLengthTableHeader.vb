@@ -90,6 +90,9 @@ Public Class PerDetonatorByLegLengthTableHeader
 
 #Region " Constants "
 
+    ''' <summary>A length setting, taken off the Blank and Color columns.</summary>
+    Public Const LENGTH_PROPERTY_IDENTIFIER As String = "Length"
+
 #End Region
 
 #Region " Properties "

@@ -17,6 +17,8 @@ Public Class PerHoleTableHeader
 
     Public Const COLUMN_VALUE_PROPERTY_IDENTIFIER As String = "ColumnValue"
     Public Const CUSTOM_FORMULA_PROPERTY_IDENTIFIER As String = "CustomFormula"
+    ''' <summary>The start-delay setting of the delay columns (StartDelay, Delays, UniqueDelays); no property of the header bears it yet.</summary>
+    Public Const START_DELAY_PROPERTIES_IDENTIFIER As String = "StartDelayProperties"
 
     Protected _model As HoleTableRowModel
 
@@ -689,7 +691,7 @@ Public Class PerHoleTableHeader
             Case TableField.RemoteDrilling
                 allowed.AddRange(GetRoundingProperties(False))
                 allowed.AddRange(GetUnitProperties())
-                allowed.Add(UNIT_PROPERTIES_IDENTIFIER)
+                allowed.Add(UNITS_PROPERTY_IDENTIFIER)
             Case TableField.StartDelay,
                 TableField.Delays,
                 TableField.UniqueDelays

@@ -1181,7 +1181,7 @@ Public Class PerRingTableHeader
         If ringEntity Is Nothing Then
             Return Nothing
         End If
-        Return ringEntity.RingSet.Scenario.Project.GetAllMeshesOfType(AegisMesh.MeshType.Void).GetRingHoleCollar(ringEntity.Ring)
+        Return ringEntity.RingSet.Scenario.Project.GetAllMeshesOfType(AegisMesh.MeshType.Void).CalculateProjectedCollarCentroid(ringEntity.Ring)
     End Function
 
 

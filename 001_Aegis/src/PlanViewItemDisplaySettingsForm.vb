@@ -3,6 +3,15 @@ Public Class PlanViewItemDisplaySettingsForm
 
     Private root As PlanViewItemDisplaySettings
 
+    ''' <summary>The options of a report's plan view: its overlays and grid pages.</summary>
+    Public Sub New(global_settings As GlobalSettings, settings As PlanViewItemDisplaySettings)
+        MyBase.New(global_settings)
+        InitializeComponent()
+        root = settings
+        _subSections.Add(New PlanViewItemDisplaySettingsSection(global_settings, settings))
+        AddControls()
+    End Sub
+
     Private Sub btn_save_to_defaults_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_save_to_defaults.Click
         ' Does nothing unless both the global settings and this dialog's settings exist.
         If _global IsNot Nothing Then

@@ -10,6 +10,16 @@ Public Class PlanViewItemDisplaySettingsSection
     Private gridSettings As AxisDisplaySettingsSection
     Private displaySettings As PlanViewItemDisplaySettings
 
+    ''' <summary>The plan view's overlays page, with the page of its grid under it.</summary>
+    Public Sub New(global_settings As GlobalSettings, settings As PlanViewItemDisplaySettings)
+        MyBase.New(global_settings, settings)
+        InitializeComponent()
+        displaySettings = settings
+        gridSettings = New AxisDisplaySettingsSection(global_settings, settings.GridSettings)
+        AddSubSection(node_parent, gridSettings)
+        BindPage()
+    End Sub
+
     Private Sub BindPage()
         ' Clear first: adding a second binding for Checked on the same control throws.
         Me.chk_grid_visible.DataBindings.Clear()

@@ -9,7 +9,18 @@ Public Class PlaneEditor
 #End Region
 
 #Region "Constructor"
-
+    ''' <summary>Edits the equation of one plane: the four inputs are the controller's normal and offset.</summary>
+    Public Sub New(globalSettings As GlobalSettings, plane As AegisPlane, viewport As UU_CAD.CADViewportControl)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        oViewportControl = viewport
+        oPlaneEditorController = New PlaneEditorController(plane)
+        di_x.DataBindings.Add("Value", oPlaneEditorController, NameOf(PlaneEditorController.X), True, DataSourceUpdateMode.OnPropertyChanged)
+        di_y.DataBindings.Add("Value", oPlaneEditorController, NameOf(PlaneEditorController.Y), True, DataSourceUpdateMode.OnPropertyChanged)
+        di_z.DataBindings.Add("Value", oPlaneEditorController, NameOf(PlaneEditorController.Z), True, DataSourceUpdateMode.OnPropertyChanged)
+        di_d.DataBindings.Add("Value", oPlaneEditorController, NameOf(PlaneEditorController.d), True, DataSourceUpdateMode.OnPropertyChanged)
+        lbl_eqn.DataBindings.Add("Text", oPlaneEditorController, NameOf(PlaneEditorController.Equation))
+    End Sub
 #End Region
 
 #Region "Control Events"

@@ -13,6 +13,14 @@ Public Class PlaneEditorController
 
     End Sub
 
+    ''' <summary>Edits a copy of the plane; the plane as it was is kept for RestorePlane.</summary>
+    Public Sub New(plane As AegisPlane)
+        m_working = plane
+        m_beforePlane = New AegisPlane(plane)
+        m_controlledPlane = New AegisPlane(plane)
+        UpdateProperties()
+    End Sub
+
     Private Sub UpdateProperties()
         ' The name is passed explicitly because CallerMemberName would otherwise supply
         ' "UpdateProperties" as the changed property.

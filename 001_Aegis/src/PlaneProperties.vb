@@ -10,6 +10,20 @@ Public Class PlaneProperties : Inherits ChildFormSuperClass
 
     Private _PropertyViewModel As PlanePropertyViewModel
 
+    ''' <summary>The properties of one plane; the viewport stays disabled while the window is open.</summary>
+    Public Sub New(globalSettings As GlobalSettings, plane As AegisPlane, title As String, viewport As CADViewportControl)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        Me.Text = title
+        _actp = viewport
+        _PropertyViewModel = New PlanePropertyViewModel(plane)
+        bind_controls()
+        If _actp IsNot Nothing Then _actp.Enabled = False
+        AddHandler FormClosing, AddressOf PlaneProperties_FormClosing
+        AddHandler FormClosed, AddressOf ElementProperties_Closing
+        AddHandler HelpButtonClicked, AddressOf plane_properties_help_requested
+    End Sub
+
     ' handle the bindings of controls to the V/M
     Private Sub bind_controls()
 #Region "object info tab bindings"
@@ -20,15 +34,15 @@ Public Class PlaneProperties : Inherits ChildFormSuperClass
         ' edits made before closing.
         txtb_plane_name.DataBindings.Add("Text", _PropertyViewModel, "Name", True, DataSourceUpdateMode.OnPropertyChanged)
         rtb_comments.DataBindings.Clear()
-        rtb_comments.DataBindings.Add("Rtf", _PropertyViewModel, "Description", True, DataSourceUpdateMode.OnPropertyChanged)
+        rtb_comments.DataBindings.Add("Rtf", _PropertyViewModel, NameOf(PlanePropertyViewModel.Comments), True, DataSourceUpdateMode.OnPropertyChanged)
 #End Region
 #Region "mesh tab bindings"
         SwitchButton_Visible.DataBindings.Clear()
-        SwitchButton_Visible.DataBindings.Add("Value", _PropertyViewModel, "Visible", True, DataSourceUpdateMode.OnPropertyChanged)
+        SwitchButton_Visible.DataBindings.Add("Value", _PropertyViewModel, NameOf(PlanePropertyViewModel.PlaneVisible), True, DataSourceUpdateMode.OnPropertyChanged)
         SwitchButton_Transparent.DataBindings.Clear()
-        SwitchButton_Transparent.DataBindings.Add("Value", _PropertyViewModel, "IsTransparent", True, DataSourceUpdateMode.OnPropertyChanged)
+        SwitchButton_Transparent.DataBindings.Add("Value", _PropertyViewModel, NameOf(PlanePropertyViewModel.PlaneTransparent), True, DataSourceUpdateMode.OnPropertyChanged)
         colorP_meshColor.DataBindings.Clear()
-        colorP_meshColor.DataBindings.Add("Color", _PropertyViewModel, "Color", True, DataSourceUpdateMode.OnPropertyChanged)
+        colorP_meshColor.DataBindings.Add("Color", _PropertyViewModel, NameOf(PlanePropertyViewModel.PlaneDesignColor), True, DataSourceUpdateMode.OnPropertyChanged)
 #End Region
     End Sub
     Public Sub tags_token_editor_ValidateToken(ByVal sender As Object, ByVal e As EventArgs) Handles tags_token_editor.Validated, tags_token_editor.RemovingToken

@@ -30,6 +30,20 @@ Public Class PlanePropertyViewModel
     Public Sub New()
     End Sub
 
+    ''' <summary>Edits go into the given plane; a copy of it as it was is kept for RestorePlane.</summary>
+    Public Sub New(plane As AegisPlane)
+        aegis_plane_base_version = plane
+        aegis_plane_editor_version = New AegisPlane(plane)
+        _name = plane.ID
+        _comments = plane.Comments
+        _visible = plane.Visible
+        _d_color = plane.Color
+        _created_by = plane.CreatedBy
+        _created_date = If(plane.CreatedDate.HasValue, plane.CreatedDate.Value.ToString(), String.Empty)
+        _modified_by = plane.Metadata?.UpdatedBy
+        AddHandler plane.PropertyChanged, AddressOf plane_PropertyChanged
+    End Sub
+
     Private Sub plane_PropertyChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
         'If any component of the plane changes, update the metadata.
         Me.ModifiedBy = aegis_plane_base_version.Metadata.UpdatedBy

@@ -24,6 +24,18 @@ Public Class PrimingPointGrid
 	''' Used for positioning the settings dialog.
 	''' </summary>
 	Private ReadOnly owner_control As Control
+
+	''' <summary>The priming point table of the main window (owner places its settings window).</summary>
+	Public Sub New(globalSettings As GlobalSettings, owner As Control)
+		InitializeComponent()
+		app_settings = globalSettings
+		owner_control = owner
+		viewmodel = New PrimingPointGridViewModel(globalSettings)
+		AddHandler viewmodel.RowsUpdated, AddressOf viewmodel_PropertyChanged
+		AddHandler viewmodel.SelectedRowsUpdated, AddressOf ViewModel_SelectionChanged
+		AddHandler viewmodel.GridSettingsUpdated, AddressOf viewmodel_SettingsChanged
+		AssembleGrid()
+	End Sub
 	''' <summary>
 	''' This is the order column, needed for sorting.
 	''' </summary>

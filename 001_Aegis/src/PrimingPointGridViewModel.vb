@@ -23,6 +23,19 @@ Public Class PrimingPointGridViewModel
     Private ReadOnly _pendingActions As List(Of ICommandExecutor)
     Private ReadOnly _primingPointProject As ProjectInteractionObject
 
+    ''' <summary>The priming points of the active ring, as rows; follows the program's interaction object.</summary>
+    Public Sub New(settings As GlobalSettings)
+        _settings = settings
+        _pendingActions = New List(Of ICommandExecutor)
+        _primingPointProject = settings.InteractionObject
+        _selectedRows = New List(Of PrimingPointGridBindingRow)
+        AddHandler _primingPointProject.ActiveProjectChanged, AddressOf UpdateGridSettingsReference
+        AddHandler _primingPointProject.ActiveRingChanged, AddressOf OnActiveSelectedRingChanged
+        AddHandler _primingPointProject.ActiveRingEntityPrimingPointCollectionChanged, Sub() UpdateAllTheRows()
+        AddHandler _primingPointProject.ActivePrimingPointChanged, Sub() UpdateSelectedRows()
+        UpdateGridSettingsReference(Nothing)
+    End Sub
+
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
     Public Sub OnPropertyChanged(str As String)
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(str))

@@ -34,6 +34,29 @@ Public Partial Class ProjectForm5
     ''' ActiveProject passes through a newly created default project before it is set to
     ''' WorkingProject, so the final assignment never starts from the same object.
     ''' </summary>
+    ''' <summary>
+    ''' The project's properties; with createProject, a new project made from the default one,
+    ''' which becomes the active project only when OK is pressed.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, createProject As Boolean)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        ProjectCreated = createProject
+        WorkingProject = _global.ActiveProject
+        If createProject Then _global.ActiveProject = _global.CreateDefaultProject()
+
+        Dim header = _global.ActiveProject.Header
+        ProjectNameTextBox.DataBindings.Add("Text", header, NameOf(ProjectHeader.Id), False, DataSourceUpdateMode.OnPropertyChanged)
+        LocationTextbox.DataBindings.Add("Text", header, NameOf(ProjectHeader.Location), False, DataSourceUpdateMode.OnPropertyChanged)
+        NameTextbox.DataBindings.Add("Text", header, NameOf(ProjectHeader.CreatedBy), False, DataSourceUpdateMode.OnPropertyChanged)
+        KeywordsTextbox.DataBindings.Add("Text", header, NameOf(ProjectHeader.Keywords), False, DataSourceUpdateMode.OnPropertyChanged)
+        DescriptionTextBox.DataBindings.Add("Text", header, NameOf(ProjectHeader.Description), False, DataSourceUpdateMode.OnPropertyChanged)
+        BindMineProjectList()
+
+        AddHandler FormClosed, AddressOf ProjectForm_FormClosed
+        AddHandler HelpButtonClicked, AddressOf ProjectForm_HelpButtonClicked
+    End Sub
+
     Private Sub ProjectForm_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
 
         '   Return to previous project on repository

@@ -5,7 +5,6 @@ Imports UUBase.Common.Math.Units
 Imports UUBase.Common.Core
 Imports CalteNor.StromaSuperGrid.Columns
 Imports calmeZo.GlobalResources
-Imports UUBase.Common.Application
 
 ''' <summary>
 ''' Grid of detonator delays with two columns, delay time and delay number. A row is highlighted as
@@ -34,9 +33,9 @@ Public Class PyrotechnicDelaysChartControl
             Return Me._RowBindingList
         End Get
         Set(ByVal value As BindingList(Of DetonatorDelay))
-            ' In runtime evaluation mode the new list is ignored and the getter keeps returning
+            ' At design time the new list is ignored and the getter keeps returning
             ' the previous one.
-            If IsRunTimeEvaluationMode Then Return
+            If Me.DesignMode Then Return
 
             ' Detach from the old list first, so that its later changes no longer repaint rows of
             ' this grid.
@@ -68,7 +67,7 @@ Public Class PyrotechnicDelaysChartControl
     End Property
 
     Public Sub InitializeDisplayStyle()
-        If Not IsRunTimeEvaluationMode Then
+        If Not Me.DesignMode Then
             PrimaryGrid.ShowRowHeaders = False
             PrimaryGrid.UseAlternateColumnStyle = True
             PrimaryGrid.DefaultVisualStyles.GroupHeaderStyles.Default.UnderlineColor = Color.Transparent
@@ -86,7 +85,7 @@ Public Class PyrotechnicDelaysChartControl
 
     'Creates column definitions and default values
     Private Sub InitializeColumns()
-        If Not IsRunTimeEvaluationMode Then
+        If Not Me.DesignMode Then
             'Column 0
             'Delay time
             DelayTimeColumn = New ColumnDouble
@@ -153,7 +152,7 @@ Public Class PyrotechnicDelaysChartControl
         End Sub
 
     Private Sub RowBindingListOnListChanged(ByVal sender As Object, ByVal e As ListChangedEventArgs)
-        If IsRunTimeEvaluationMode Then Return
+        If Me.DesignMode Then Return
         ' After an add, every row is checked again. Colours are only applied here, never removed.
         If (e.ListChangedType = ListChangedType.ItemAdded) Then
             If (_RowBindingList IsNot Nothing) AndAlso Me.PrimaryGrid.Rows.Count > 0 Then
@@ -200,7 +199,7 @@ Public Class PyrotechnicDelaysChartControl
     ''' cleared.
     ''' </summary>
     Private Sub BindingManagerDataSource(ByVal sender As Object, ByVal e As EventArgs)
-        If Not IsRunTimeEvaluationMode Then
+        If Not Me.DesignMode Then
             If (_RowBindingList IsNot Nothing) AndAlso Me.PrimaryGrid.Rows.Count > 0 Then
                 For i = 0 To _RowBindingList.Count - 1
                     If IsDelayNumberDuplicate(_RowBindingList.Item(i).DelayNumber, i) Then

@@ -11,6 +11,14 @@ Public Class RemoteDrillingSettingsSection
     Private granularity As SettingsEnumerations.GridType
     Private remoteDrillingSettings As RemoteDrillingSettings
 
+    ''' <summary>The remote drilling boundaries of a report's ring views, in a grid.</summary>
+    Public Sub New(global_settings As GlobalSettings, settings As RemoteDrillingSettings)
+        MyBase.New(global_settings, settings)
+        InitializeComponent()
+        remoteDrillingSettings = settings
+        InitializeUi()
+    End Sub
+
     Private Sub InitializeUi()
 
         ' remoteDrillingSettings must be set before this runs.

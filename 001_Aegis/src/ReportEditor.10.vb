@@ -360,7 +360,7 @@ Partial Public Class ReportEditor
     End Sub
 
     Private Sub ProjectCosts_Click(sender As Object, e As EventArgs)
-        report_editor.InsertionType = GetType(Aegis.ProjectCostTableItem)
+        report_editor.InsertionType = GetType(Aegis.ProjectContext_ScenarioCostsItemsTable)
     End Sub
 
 

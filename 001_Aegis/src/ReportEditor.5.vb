@@ -62,11 +62,13 @@ Partial Public Class ReportEditor
             Exit Sub
         End If
 
-        ApplyLicense(_global.License)
+        Pro_AdvancedCostingChange(_global.License)
 
-        _globalBindings.BindingProperty(CPropertyName.RibbonStyle).Add(Me, NameOf(RibbonColorScheme), NameOf(Global_OnStylesChanged))
-        _globalBindings.BindingProperty(CPropertyName.RibbonStyle).Add(Splitter1, "BackColor", NameOf(Global_OnStylesChanged))
-        _globalBindings.BindingProperty(CPropertyName.RibbonStyle).Add(Splitter2, "BackColor", NameOf(Global_OnStylesChanged))
+        ' The editor follows the program's theme: its panels take the theme's style, the splitters its panel colour.
+        _globalBindings = New CalteNor.Common.Databinding.RecursiveDataBindingController(_global)
+        _globalBindings.BindingProperty(NameOf(GlobalSettings.Theme)).Add(Me, NameOf(RibbonColorScheme), Theme.PI_APPLICATIONSTYLE_UI)
+        _globalBindings.BindingProperty(NameOf(GlobalSettings.Theme)).Add(Splitter1, "BackColor", Theme.PANEL_COLOR_PROPERTY_IDENTIFIER)
+        _globalBindings.BindingProperty(NameOf(GlobalSettings.Theme)).Add(Splitter2, "BackColor", Theme.PANEL_COLOR_PROPERTY_IDENTIFIER)
 
         Try
             ' The editor works on a clone, so _report stays untouched while editing and
@@ -78,8 +80,6 @@ Partial Public Class ReportEditor
             MessageBox.Show(ec.Message, My.Resources.UI_Strings.str_Printer_Issue, MessageBoxButtons.OK, MessageBoxIcon.Stop)
             Exit Sub
         End Try
-
-        AutoSaveConfigure()
 
         Select Case _report.Type
             Case Report.ReportType.ProjectReport
@@ -141,7 +141,6 @@ Partial Public Class ReportEditor
         ' This handler is attached only after the checkbox has been set from the report, so that
         ' initial assignment raises no change.
         AddHandler chb_print_interleave_pages.CheckedChanged, AddressOf chb_print_interleave_pages_CheckChanged
-        SetupVariablesSpace()
         ' This setting is application-wide and affects every form, not just this editor.
         Application.VisualStyleState = VisualStyles.VisualStyleState.ClientAndNonClientAreasEnabled
         rc_save.RecalcLayout()
@@ -153,14 +152,8 @@ Partial Public Class ReportEditor
     End Sub
 
     Private Sub ReportEditorSelectionChanged(sender As Object, e As NotifyCollectionChangedEventArgs)
-        ' Only selection changes raised by a page editor update the ribbon per page. The checks
-        ' below run for any sender.
-        If TypeOf sender Is ReportPageEditor Then
-            Dim page As ReportPageEditor = DirectCast(sender, ReportPageEditor)
-            If page IsNot Nothing Then
-                UpdateRibbonItemsOnSelectionChange(page.Page, e)
-            End If
-        End If
+        ' The arrange, delete and clipboard items and the property grid follow the page editor's
+        ' SelectedItems change (OnPageEditorPropertyChanged). The checks below run for any sender.
 
         ' The grid button is shown when at least one plan, blast plan or ring view is selected.
         ' Item settings appear only when exactly one view, long sections included, is selected.
@@ -197,30 +190,38 @@ Partial Public Class ReportEditor
 
     End Sub
 
+    ''' <summary>
+    ''' The slot view, CAD view and hole options of the ribbon act on the selected items of their
+    ''' kind: each group is enabled while such an item is selected.
+    ''' </summary>
+    Private Sub update_grid_glyphs(slotSelected As Boolean, cadSelected As Boolean, holeTableSelected As Boolean)
+        rc_slot_viewing_options.Enabled = slotSelected
+        rc_cad_viewing_options.Enabled = cadSelected
+        rc_hole.Enabled = holeTableSelected
+    End Sub
+
     Private Sub HandlePlanElementChanged(sender As Object, e As ObservableCollectionWithElementPropertyChanged(Of IReportItem).ElementPropertyChangedEventArgs)
         If TypeOf e.Element Is SlotViewItem Then
-            If e.PropertyName = NameOf(SlotViewItem.Mirrored) Then
+            If e.PropertyName = SlotViewItem.SHOW_GRID_PROPERTY_IDENTIFIER Then
                 UpdateLayoutGrid()
             End If
         End If
 
         If TypeOf e.Element Is PlanViewItem Then
-            If e.PropertyName = NameOf(PlanViewItem.DisplayScale) Then
+            If e.PropertyName = PlanViewItem.PI_DISPLAY_SETTINGS Then
                 UpdateRingLayoutGrid()
             End If
         End If
 
         If TypeOf e.Element Is BlastPlanViewItem Then
-            ' NameOf yields only the member name, so this matches a DisplayScale change on
-            ' BlastPlanViewItem as well.
-            If e.PropertyName = NameOf(PlanViewItem.DisplayScale) Then
+            If e.PropertyName = NameOf(BlastPlanViewItem.DisplaySettings) Then
                 UpdateRingLayoutGrid()
             End If
         End If
 
 
         If TypeOf e.Element Is RingViewItem Then
-            If e.PropertyName = NameOf(RingViewItem.To) Then
+            If e.PropertyName = RingViewItem.PI_DISPLAY_SETTINGS Then
                 UpdateRingLayoutGrid()
             End If
         End If
@@ -228,9 +229,9 @@ Partial Public Class ReportEditor
         Dim timing As BlastTimingItem = TryCast(e.Element, BlastTimingItem)
 
         If timing IsNot Nothing Then
-            If e.PropertyName = NameOf(BlastTimingItem.Connection) Then
+            If e.PropertyName = BlastTimingItem.PI_CONTEXT_CHANGED Then
                 ' Measure needs a Graphics, so one is borrowed from the form and disposed at once
-                ' after a Connection change.
+                ' after a context change.
                 Using gr = Me.CreateGraphics
                     timing.Measure(gr)
                 End Using
@@ -364,6 +365,7 @@ Partial Public Class ReportEditor
                 printer.Report.Dispose()
             End If
         End If
+        _globalBindings?.Dispose()
     End Sub
 
     Private Sub PopulatePrinterSettings()

@@ -159,6 +159,26 @@ Partial Public Class ReportEditor
 
     Private m_Loaded As Boolean
 
+    ''' <summary>The arrange, delete, cut and copy items act on the selected items.</summary>
+    Private Sub setReportEditButtons()
+        Dim hasSelection = report_editor IsNot Nothing AndAlso report_editor.SelectedItems.Count() <> 0
+        Me.btn_items_arrange.Enabled = hasSelection
+        Me.btn_items_delete.Enabled = hasSelection
+        Me.btn_clipboard_cut.Enabled = hasSelection
+        Me.btn_clipboard_copy.Enabled = hasSelection
+    End Sub
+
+    ''' <summary>Printing and its preview need the print document.</summary>
+    Private Sub setReportExportButtons()
+        Me.btn_print.Enabled = printer IsNot Nothing
+        Me.btn_print_preview.Enabled = printer IsNot Nothing
+    End Sub
+
+    ''' <summary>Save As is offered only when the report is a template.</summary>
+    Private Sub setReportFileButtons()
+        Me.btn_save_as.Visible = printer IsNot Nothing AndAlso printer.Report.Template
+    End Sub
+
     ''' <summary>
     ''' Handles a page change by refreshing the property grid and every action group. It also marks
     ''' the editor as loaded and enables saving.

@@ -28,13 +28,13 @@ Partial Public Class ReportEditor
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_item_blast_long_legend_click(sender As Object, e As EventArgs)
 #Enable Warning IDE1006 ' Benennungsstile
-        report_editor.InsertionType = GetType(Geometry.ItemInclRingProperties)
+        report_editor.InsertionType = GetType(RingPropertiesItem)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
     Private Sub mi_item_ring_properties_click(sender As Object, e As EventArgs) Handles mi_ring_properties.Click
 #Enable Warning IDE1006 ' Benennungsstile
-        report_editor.InsertionType = GetType(Geometry.ItemInclRingProperties2)
+        report_editor.InsertionType = GetType(RingPropertiesItem)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile

@@ -156,7 +156,8 @@ Partial Public Class ReportItemCollection
         GetType(SlotViewItem),
         GetType(StopeDiameterTableItem),
         GetType(VODGraphItem_DEPRECATED),
-        GetType(WeightPerDelayTable)
+        GetType(WeightPerDelayTable),
+        GetType(PrimerTableItem)
         }
 #End Region
 

@@ -22,6 +22,26 @@ Public Class ReportNode
     Private _project As Project    'Create scenario from blasts is used as a project now... Don't set anything to "_blast" later on...
     Private _binaryReport As BinaryReport
 
+    Public Sub New(binaryReport As BinaryReport, scenario As Scenario)
+        _binaryReport = binaryReport
+        _scenario = scenario
+    End Sub
+
+    Public Sub New(binaryReport As BinaryReport, project As Project)
+        _binaryReport = binaryReport
+        _project = project
+    End Sub
+
+    Public Sub New(binaryReport As BinaryReport, ringSet As RingSet)
+        _binaryReport = binaryReport
+        _ringset = ringSet
+    End Sub
+
+    Public Sub New(binaryReport As BinaryReport, blast As Blast)
+        _binaryReport = binaryReport
+        _blast = blast
+    End Sub
+
     Public Property BinaryReport As BinaryReport
         Get
             Return _binaryReport

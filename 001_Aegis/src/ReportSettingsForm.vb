@@ -6,6 +6,15 @@ Public Class ReportSettingsForm
 
     Private _reportSettings As ReportSettings
 
+    ''' <summary>The options of a report: remote drilling and explosive icon pages.</summary>
+    Public Sub New(global_settings As GlobalSettings, settings As ReportSettings)
+        MyBase.New(global_settings)
+        InitializeComponent()
+        _reportSettings = settings
+        _subSections.Add(New ReportSettingsSection(global_settings, settings))
+        AddControls()
+    End Sub
+
     Private Sub btn_save_to_defaults_Click( _
            ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_save_to_defaults.Click
 

@@ -20,6 +20,17 @@ Public Class ReportSettingsSection
     End Property
 
 #Region "Methods"
+    ''' <summary>The report's settings: the remote drilling and explosive icon pages.</summary>
+    Public Sub New(global_settings As GlobalSettings, settings As ReportSettings)
+        MyBase.New(global_settings, settings)
+        InitializeComponent()
+        ReportSettings = settings
+        RemoteDrillingSettingsSection = New RemoteDrillingSettingsSection(global_settings, settings.RemoteDrillingSettings)
+        IconSettingsSection = New IconSettingsSection(global_settings, settings.ExplosiveIconSettings)
+        AddSubSection(node_parent, RemoteDrillingSettingsSection)
+        AddSubSection(node_parent, IconSettingsSection)
+        Init()
+    End Sub
 #End Region
 
 

@@ -15,6 +15,16 @@ Public Class RestoreSettingsForm
     ''' </summary>
     Private initFinished As Boolean = False
 
+    ''' <summary>Chooses what to restore from the opened settings backup.</summary>
+    Public Sub New(globalSettings As GlobalSettings, restoreSettings As RestoreSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        rs = restoreSettings
+        initFinished = True
+        UpdateEnabledStatusForCheckBoxes()
+        AddHandler FormClosed, AddressOf ModalFormClosed
+    End Sub
+
 #End Region
 
 #Region " Event Handlers "

@@ -245,8 +245,8 @@ Public Class RingHoleCostTableHeader
         End Sub
 
         Protected Overrides Function CreateNewItemTypes() As Type()
-            ' Only TextHeader items can be created from this editor.
-            Return {GetType(TextHeader)}
+            ' Only this header's items can be created from this editor.
+            Return {GetType(RingHoleCostTableHeader)}
         End Function
     End Class
 

@@ -115,6 +115,12 @@ Partial Public Class RingMarker
         Private _sortOrder As TableSortOptions.RingSortOrderOptions
         Private _cache As Dictionary(Of String, String())
 
+        Public Sub New(sortOrder As TableSortOptions.RingSortOrderOptions, ascending As Boolean)
+            _sortOrder = sortOrder
+            _ascending = ascending
+            _cache = New Dictionary(Of String, String())
+        End Sub
+
         Private Function Compare(curRing As RingMarker, nextRing As RingMarker) As Integer Implements IComparer(Of RingMarker).Compare
 
             Dim temp As Integer

@@ -6,6 +6,12 @@ Public Class RingMeshResultsNode
     Private m_scenario As Scenario
     Private m_rmr As RingMeshResults
 
+    Public Sub New(rmr As RingMeshResults, scenario As Scenario)
+        MyBase.New()
+        m_rmr = rmr
+        m_scenario = scenario
+    End Sub
+
     Public Property RingMeshResults As RingMeshResults
         Get
             Return Me.m_rmr

@@ -111,6 +111,7 @@ Partial Public Class RingSet
             End If
             GeometryChanged()
         End If
+        OnPropertyChanged(My.Resources.UI_Strings.str_Structure_Changed)
     End Sub
 
     ''' <summary>

@@ -102,7 +102,6 @@ Public Class RingSetNode
         AddChildren()
         AddHandler _ringSet.PropertyChanged, AddressOf RingSet_PropertyChanged
         AddHandler _ringSet.BinaryReports.CollectionChanged, AddressOf RingSet_ReportsChanged
-        AddHandler _ringSet.RingEntities.CollectionChanged, AddressOf BinaryReports_CollectionChanged
     End Sub
 
     Private Sub AddChildren()
@@ -410,8 +409,8 @@ Public Class RingSetNode
 #End Region
 
     Private Sub RingSet_PropertyChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs)
-        ' The property name is compared with a localized resource string, so whatever raises
-        ' the event has to use that same resource value or children are never rebuilt.
+        ' The ring set raises this resource name whenever its rings are added, removed, replaced
+        ' or reordered (RingSet.PerformOnCollectionChanged).
         If e.PropertyName = My.Resources.UI_Strings.str_Structure_Changed Then
             clearChildren()
             AddChildren()

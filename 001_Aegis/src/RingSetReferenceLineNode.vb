@@ -149,7 +149,7 @@ Public Class RingSetReferenceLineNode
 
     Public Overrides ReadOnly Property Status As ProjectTree.NodeClass.AbstractProjectTreeNode.StatusTypes
         Get
-            Return StatusTypes.NoStatus
+            Return StatusTypes.OkStatus
         End Get
     End Property
 

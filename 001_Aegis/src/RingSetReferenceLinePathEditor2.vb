@@ -3,6 +3,13 @@ Partial Class RingSetReferenceLinePathEditor2
 
     Private MyRingSetReferenceLineNode As RingSetReferenceLineNode
 
+    ''' <summary>The path editor for a ring set's reference line: the new path goes to the tree node (ReplacePath).</summary>
+    Public Sub New(globalSettings As GlobalSettings, path As AegisPath, node As RingSetReferenceLineNode)
+        MyBase.New(globalSettings, path)
+        InitializeComponent()
+        MyRingSetReferenceLineNode = node
+    End Sub
+
 
     Protected Overrides Sub ReplacePath(ByVal new_path As AegisPath)
         Dim rs = _global.ActiveProject.ActiveScenario.ActiveRingSet

@@ -3,6 +3,19 @@ Public Class RingViewItemDisplaySettingsForm
 
     Private CantReset As RingViewItemDisplaySettings
 
+    ''' <summary>
+    ''' The options of a report's ring view: its display settings pages, then the report-wide
+    ''' settings the ring views draw with (remote drilling, explosive icons).
+    ''' </summary>
+    Public Sub New(global_settings As GlobalSettings, settings As RingViewItemDisplaySettings, reportSettings As ReportSettings)
+        MyBase.New(global_settings)
+        InitializeComponent()
+        CantReset = settings
+        _subSections.Add(New RingViewItemDisplaySettingsSection(global_settings, settings))
+        If reportSettings IsNot Nothing Then _subSections.Add(New ReportSettingsSection(global_settings, reportSettings))
+        AddControls()
+    End Sub
+
     Private Sub btn_save_to_defaults_Click(sender As Object, e As EventArgs) Handles btn_save_to_defaults.Click
         ' Does nothing until both _global and CantReset are set.
         If _global IsNot Nothing AndAlso CantReset IsNot Nothing Then

@@ -13,6 +13,18 @@ Public Class RingViewItemDisplaySettingsSection : Inherits AbstractTreeBasedOpti
     Private m_RingViewItemDisplaySettings As RingViewItemDisplaySettings
 #End Region
 
+    ''' <summary>The ring view's overlays page (grid type), with the grid and priming point pages under it.</summary>
+    Public Sub New(global_settings As GlobalSettings, settings As RingViewItemDisplaySettings)
+        MyBase.New(global_settings, settings)
+        InitializeComponent()
+        m_RingViewItemDisplaySettings = settings
+        m_AxesDisplaySettingsSection = New AxisDisplaySettingsSection(global_settings, settings.GridSettings)
+        m_PrimingPointSettingsSection = New PrimingPointDisplaySettingsSection(global_settings, settings.PrimingPointDisplaySettings)
+        AddSubSection(node_parent, m_AxesDisplaySettingsSection)
+        AddSubSection(node_parent, m_PrimingPointSettingsSection)
+        BindItemData()
+    End Sub
+
 #Region " properties "
 
     Public ReadOnly Property GridSettingsNode As DevComponents.AdvTree.Node

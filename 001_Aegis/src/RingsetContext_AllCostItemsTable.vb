@@ -46,9 +46,9 @@ Public Class RingsetContext_AllCostItemsTable
 
         Dim rows As New List(Of String())
         Dim errors = CostModelTableItemHelper.CheckErrors_ringsetContext(_ringSet)
-        ' The list always starts with the cost object type. Each header that maps to a scenario
+        ' The list always starts with the costed product. Each header that maps to a scenario
         ' cost item adds that item's type.
-        Dim TangibleTypeString As List(Of String) = New List(Of String)({Aegis.EnumParser.TangibleTypeEnumToString(EnumParser.GeneralizedTangibleTypes.CostObject)})
+        Dim TangibleTypeString As List(Of String) = New List(Of String)({ScenarioCostItem.NameOf_CostVehicle})
         If String.IsNullOrEmpty(errors) Then
             Dim tempItem As String = Nothing
 

@@ -39,9 +39,9 @@ Partial Public Class RingsetContext_ProductTable
         If Not String.IsNullOrEmpty(errors) Then
             Return CostModelTableItemHelper.ProcessErrors(errors, _headers.ToList())
         End If
-        ' The Product category is always requested; columns whose field maps to an empty cost item
+        ' The product kind is always grouped on; columns whose field maps to an empty cost item
         ' add nothing.
-        Dim scenario_costrowItems As List(Of String) = New List(Of String) From {ScenarioCostRuleBase.CostRuleCategory.Product.ToString}
+        Dim scenario_costrowItems As List(Of String) = New List(Of String) From {ScenarioCostItem.NameOf_AppliedCostVehicle}
 
         'Grab unique non-null items on table.
         For Each row As RingsetProductCostTableHeader In _headers

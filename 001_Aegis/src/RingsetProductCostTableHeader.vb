@@ -290,8 +290,8 @@ Public Class RingsetProductCostTableHeader
         End Sub
 
         Protected Overrides Function CreateNewItemTypes() As Type()
-            ' Only ProductCostDataRow items can be added through this editor.
-            Return New Type() {GetType(ProductCostDataRow)}
+            ' Only product cost headers can be added through this editor.
+            Return New Type() {GetType(RingsetProductCostTableHeader)}
         End Function
     End Class
 

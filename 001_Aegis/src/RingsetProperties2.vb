@@ -6,6 +6,23 @@ Public Class RingsetProperties2
     Dim thisRingset As RingSet
     Dim ok As Boolean
 
+    ''' <summary>Name and comments of a ring set, edited in place; cancel puts the old ones back (AppyChanges).</summary>
+    Public Sub New(globalSettings As GlobalSettings, ringSet As RingSet, readOnlyView As Boolean)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        thisRingset = ringSet
+        mComments = ringSet.Comments
+        mID = ringSet.ID
+        txt_name.DataBindings.Add("Text", ringSet, NameOf(RingSet.ID), False, DataSourceUpdateMode.OnValidation)
+        txtb_description.DataBindings.Add("Text", ringSet, NameOf(RingSet.Comments), False, DataSourceUpdateMode.OnValidation)
+        lbl_rings.Text = ringSet.RingEntities.Count.ToString()
+        txt_name.ReadOnly = readOnlyView
+        txtb_description.ReadOnly = readOnlyView
+        btn_ok.Enabled = Not readOnlyView
+        AddHandler FormClosed, AddressOf AppyChanges
+        AddHandler HelpButtonClicked, AddressOf RingsetProperties2_HelpButtonClicked
+    End Sub
+
     Public Sub cancelbuttonpressed(sender As Object, e As System.EventArgs) Handles btn_cancel.Click
         Me.Close()
     End Sub

@@ -8,6 +8,17 @@ Public Class ScenarioCostsForm
   Dim myScenario As Scenario
   Dim myCostModel As CostModel
 
+  ''' <summary>The costs of the scenario under its applied cost model (Main's scenario costs button and the tree's costs node).</summary>
+  Public Sub New(globalSettings As GlobalSettings, costsApplied As ScenarioCosts)
+    MyBase.New(globalSettings)
+    InitializeComponent()
+    myScenario = costsApplied.Scenario
+    myCostModel = costsApplied.AppliedCostModel
+    PopulateDefaultSummaryTable()
+    ProcessCostsSummary()
+    AddHandler FormClosing, AddressOf ScenarioCostsForm_Closing
+  End Sub
+
   Private Sub PopulateDefaultSummaryTable()
 
     Me.CostsSummaryTable.CostModelAppliedToScenario = myScenario.CostsApplied

@@ -27,6 +27,15 @@ Public Class ScenarioCostsSuperGrid
     Private TotalColumn As GridColumn
     Private CurrencyFormatterUnsigned As CurrencyFormatter
 
+    ''' <summary>The grid set up once: its filtering and footer totals (InitializeGrid), its look (GridConfig), the labels of empty groups and the colour of unpriced items.</summary>
+    Public Sub New()
+        InitializeComponent()
+        InitializeGrid()
+        GridConfig()
+        AddHandler StromaGrid1.SuperGridControl1.GetGroupId, AddressOf GetGroupId
+        AddHandler StromaGrid1.SuperGridControl1.GetCellStyle, AddressOf FormatCostCell
+    End Sub
+
     Private Sub InitializeGrid()
         With StromaGrid1.PrimaryGrid
             StromaGrid1.RetainEmptyEntries = True

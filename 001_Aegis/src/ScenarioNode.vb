@@ -261,11 +261,11 @@ Public Class ScenarioNode
     End Sub
 
     Private Sub Scenario_PropertyChanged(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
-        ' These changes only need the node redrawn. The XML changes below alter children, so they
-        ' trigger a full reload.
+        ' These changes only need the node redrawn. The applied costs, block model evaluation and
+        ' comments below add or remove child nodes, so they trigger a full reload.
         If e.PropertyName = "ID" OrElse e.PropertyName = "Rings" OrElse e.PropertyName = "Visible" Then
             Update()
-        ElseIf e.PropertyName = "CollarXml" OrElse e.PropertyName = "ToeXml" OrElse e.PropertyName = "DelayXml" Then
+        ElseIf e.PropertyName = "CostsApplied" OrElse e.PropertyName = "BlockModelEvaluation" OrElse e.PropertyName = "Comments" Then
             LoadChildNodes()
         End If
     End Sub

@@ -58,6 +58,29 @@ Public Class SlotPatternEditor3
 
 #End Region
 
+    ''' <summary>Edits a copy of the slot pattern (a new one with a unique name when Nothing), as btn_open does for a file.</summary>
+    Public Sub New(globalSettings As GlobalSettings, pattern As UUBase.Common.Core.SlotPattern)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _originalSlotPattern = pattern
+        If pattern IsNot Nothing Then
+            _slotPattern = pattern.Clone
+        Else
+            _slotPattern = New UUBase.Common.Core.SlotPattern
+            _slotPattern.Id = GetUniqueSlotNameID(My.Resources.UI_Strings.str_Slot_)
+        End If
+        descriptionStromaTextbox.Text = _slotPattern.Description
+        txtBSlotName.Text = _slotPattern.Id
+        _props = New CustomSlotProperties(_slotPattern) With {.DisplayBaseUnits = DisplayBaseUnits}
+        AdvPropertyGridHoles.SelectedObject = _props
+        AdvPropertyGridHoles.HelpType = DevComponents.DotNetBar.ePropertyGridHelpType.Disabled
+        InitializeSlotProperties()
+        AddItemsToSnapButton()
+        AddItemsToAddHoleButton()
+        LoadShowOptions()
+        SlotEditor1.Slot = _slotPattern
+    End Sub
+
 #Region "Properties"
 
     Public Property DisplayBaseUnits As Boolean

@@ -11,6 +11,12 @@ Partial Public Class SplitCharge
         STEMMING_LENGTH_COLLAR_KEY = My.Resources.Keys.衒番轹娺场ぴで
         APPLY_TO_ALL_HOLES_KEY = My.Resources.Keys.衒番轹容谯洶
     End Sub
+
+    ''' <summary>Asks where to split a hole's charge (distances from the collar) and the stemming between the parts.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+    End Sub
     Public ReadOnly Property SplitDistanceFromCollar As List(Of Double)
         Get
             Return DistanceFromCollarTextbox.Values

@@ -40,6 +40,16 @@ Public Class StopeLayoutGrid
 
     Private _parent As IParentForm
 
+    ''' <summary>The ring table of the main window (its owner form is the parent of the windows it opens).</summary>
+    Public Sub New(globalSettings As GlobalSettings, parent As IParentForm)
+        InitializeComponent()
+        _settings = globalSettings
+        _parent = parent
+        InitializeSuperGrid()
+        InitializeMenu()
+        BindProperties()
+    End Sub
+
     Public Const PI_COLUMN_BURDEN_NEXT_UNIT As String = "ColumnBurdenNextUnits"
     Public Const PI_COLUMN_BURDEN_PREVIOUS_UNIT As String = "ColumnBurdenPreviousUnits"
     Public Const PI_COLUMN_DIST_START_UNIT As String = "ColumnDistStartUnits"
@@ -72,22 +82,22 @@ Public Class StopeLayoutGrid
         SuperGridControl1.PrimaryGrid.ColumnHeaderClickBehavior = ColumnHeaderClickBehavior.Select
         SuperGridControl1.PrimaryGrid.ColumnGroupHeaderClickBehavior = ColumnHeaderClickBehavior.Select
 
-        ' A checkbox editor is used for this column, bound to STOPE_PROPERTY.
-        _col_start = New GridColumn(My.Resources.UI_Strings.str_Name1) With {.DataPropertyName = STOPE_PROPERTY, .EditorType = GetType(GridCheckBoxXEditControl), .AutoSizeMode = ColumnAutoSizeMode.ColumnHeader}
+        ' A checkbox editor is used for this column, bound to the row name.
+        _col_start = New GridColumn(My.Resources.UI_Strings.str_Name1) With {.DataPropertyName = StopeLayoutGrid_BindingRow.PI_NAME, .EditorType = GetType(GridCheckBoxXEditControl), .AutoSizeMode = ColumnAutoSizeMode.ColumnHeader}
 
-        _col_prev_burden = New GridColumnDoubleWithUnits(My.Resources.UI_Strings.str_Prev) With {.UnitConverter = New UUBase.Common.Math.Units.LengthConverter(1), .DisplayTrailingZeros = True, .DefaultImperialUnit = UUBase.Common.Math.Units.LengthConverter.EnumImperialUnit.inch, .DefaultMetricUnit = UUBase.Common.Math.Units.LengthConverter.EnumMetricUnit.m, .DataPropertyName = PREVIOUS_BURDEN, .AutoSizeMode = ColumnAutoSizeMode.AllCells, .FillWeight = 100}
+        _col_prev_burden = New GridColumnDoubleWithUnits(My.Resources.UI_Strings.str_Prev) With {.UnitConverter = New UUBase.Common.Math.Units.LengthConverter(1), .DisplayTrailingZeros = True, .DefaultImperialUnit = UUBase.Common.Math.Units.LengthConverter.EnumImperialUnit.inch, .DefaultMetricUnit = UUBase.Common.Math.Units.LengthConverter.EnumMetricUnit.m, .DataPropertyName = StopeLayoutGrid_BindingRow.PI_BURDEN_PREVIOUS, .AutoSizeMode = ColumnAutoSizeMode.AllCells, .FillWeight = 100}
 
-        _col_next_burden = New GridColumnDoubleWithUnits(My.Resources.UI_Strings.str_Next) With {.UnitConverter = New UUBase.Common.Math.Units.LengthConverter(1), .DisplayTrailingZeros = True, .DefaultImperialUnit = UUBase.Common.Math.Units.LengthConverter.EnumImperialUnit.inch, .DefaultMetricUnit = UUBase.Common.Math.Units.LengthConverter.EnumMetricUnit.m, .DataPropertyName = NEXT_BURDEN, .AutoSizeMode = ColumnAutoSizeMode.AllCells, .FillWeight = 100}
+        _col_next_burden = New GridColumnDoubleWithUnits(My.Resources.UI_Strings.str_Next) With {.UnitConverter = New UUBase.Common.Math.Units.LengthConverter(1), .DisplayTrailingZeros = True, .DefaultImperialUnit = UUBase.Common.Math.Units.LengthConverter.EnumImperialUnit.inch, .DefaultMetricUnit = UUBase.Common.Math.Units.LengthConverter.EnumMetricUnit.m, .DataPropertyName = StopeLayoutGrid_BindingRow.PI_BURDEN_NEXT, .AutoSizeMode = ColumnAutoSizeMode.AllCells, .FillWeight = 100}
 
-        _col_start_dist = New GridColumnDoubleWithUnits(My.Resources.UI_Strings.str_Start3) With {.UnitConverter = New UUBase.Common.Math.Units.LengthConverter(1), .DisplayTrailingZeros = True, .DefaultImperialUnit = UUBase.Common.Math.Units.LengthConverter.EnumImperialUnit.inch, .DefaultMetricUnit = UUBase.Common.Math.Units.LengthConverter.EnumMetricUnit.m, .DataPropertyName = START_BEND, .AutoSizeMode = ColumnAutoSizeMode.AllCells, .FillWeight = 100}
+        _col_start_dist = New GridColumnDoubleWithUnits(My.Resources.UI_Strings.str_Start3) With {.UnitConverter = New UUBase.Common.Math.Units.LengthConverter(1), .DisplayTrailingZeros = True, .DefaultImperialUnit = UUBase.Common.Math.Units.LengthConverter.EnumImperialUnit.inch, .DefaultMetricUnit = UUBase.Common.Math.Units.LengthConverter.EnumMetricUnit.m, .DataPropertyName = StopeLayoutGrid_BindingRow.PI_DISTANCE_START_REFERENCE_LINE, .AutoSizeMode = ColumnAutoSizeMode.AllCells, .FillWeight = 100}
 
-        _col_end_dist = New GridColumnDoubleWithUnits(My.Resources.UI_Strings.str_End) With {.UnitConverter = New UUBase.Common.Math.Units.LengthConverter(1), .DisplayTrailingZeros = True, .DefaultImperialUnit = UUBase.Common.Math.Units.LengthConverter.EnumImperialUnit.inch, .DefaultMetricUnit = UUBase.Common.Math.Units.LengthConverter.EnumMetricUnit.m, .DataPropertyName = END_BEND, .AutoSizeMode = ColumnAutoSizeMode.AllCells, .FillWeight = 100}
+        _col_end_dist = New GridColumnDoubleWithUnits(My.Resources.UI_Strings.str_End) With {.UnitConverter = New UUBase.Common.Math.Units.LengthConverter(1), .DisplayTrailingZeros = True, .DefaultImperialUnit = UUBase.Common.Math.Units.LengthConverter.EnumImperialUnit.inch, .DefaultMetricUnit = UUBase.Common.Math.Units.LengthConverter.EnumMetricUnit.m, .DataPropertyName = StopeLayoutGrid_BindingRow.PI_DISTANCE_END_REFERENCE_LINE, .AutoSizeMode = ColumnAutoSizeMode.AllCells, .FillWeight = 100}
 
         ' This column is not visible but stays in the grid because it is the sort key. Removing it
         ' would lose the ring order.
-        _col_order = New GridColumn(My.Resources.UI_Strings.str_Order) With {.SortIndicator = SortIndicator.Automatic, .SortDirection = SortDirection.Ascending, .DataPropertyName = RING_ORDER, .ReadOnly = True, .Visible = False, .AutoSizeMode = ColumnAutoSizeMode.AllCells, .FillWeight = 100}
-        _col_az = New GridColumnAngle(My.Resources.UI_Strings.str_Azimuth) With {.DataPropertyName = AZIMUTH, .AngleConvention = AngularConverter.GetAzimuthConverter, .AutoSizeMode = ColumnAutoSizeMode.AllCells, .FillWeight = 100}
-        _col_dump = New GridColumnAngle(My.Resources.UI_Strings.str_Dump2) With {.DataPropertyName = DUMP, .isDumpAngle = True, .AutoSizeMode = ColumnAutoSizeMode.AllCells, .FillWeight = 100}
+        _col_order = New GridColumn(My.Resources.UI_Strings.str_Order) With {.SortIndicator = SortIndicator.Automatic, .SortDirection = SortDirection.Ascending, .DataPropertyName = StopeLayoutGrid_BindingRow.PI_ORDERED_INDEX, .ReadOnly = True, .Visible = False, .AutoSizeMode = ColumnAutoSizeMode.AllCells, .FillWeight = 100}
+        _col_az = New GridColumnAngle(My.Resources.UI_Strings.str_Azimuth) With {.DataPropertyName = StopeLayoutGrid_BindingRow.PI_AZIMUTH_ANGLE, .AngleConvention = AngularConverter.GetAzimuthConverter, .AutoSizeMode = ColumnAutoSizeMode.AllCells, .FillWeight = 100}
+        _col_dump = New GridColumnAngle(My.Resources.UI_Strings.str_Dump2) With {.DataPropertyName = StopeLayoutGrid_BindingRow.PI_DUMP, .isDumpAngle = True, .AutoSizeMode = ColumnAutoSizeMode.AllCells, .FillWeight = 100}
 
         btn_copy.TooltipText = My.Resources.UI_Strings.str_Copy_all_of_the_data_in_the_table
 
@@ -320,39 +330,39 @@ Public Class StopeLayoutGrid
     Private Sub BindProperties()
         'Set property bindings here for units
         btn_units_metric.DataBindings.Clear()
-        btn_units_metric.DataBindings.Add(New Binding("Checked", Controller.DisplaySettings, NameOf(Controller.DisplaySettings.Stope_Table_Project_IsProjectUnitsMetric), True, DataSourceUpdateMode.OnPropertyChanged))
+        btn_units_metric.DataBindings.Add(New Binding("Checked", Controller.DisplaySettings, NameOf(Controller.DisplaySettings.isUnitsMetric), True, DataSourceUpdateMode.OnPropertyChanged))
 
         btn_units_imperial.DataBindings.Clear()
-        btn_units_imperial.DataBindings.Add(New Binding("Checked", Controller.DisplaySettings, NameOf(Controller.DisplaySettings.Stope_Table_Project_IsProjectUnitsImperial), True, DataSourceUpdateMode.OnPropertyChanged))
+        btn_units_imperial.DataBindings.Add(New Binding("Checked", Controller.DisplaySettings, NameOf(Controller.DisplaySettings.isUnitsImperial), True, DataSourceUpdateMode.OnPropertyChanged))
 
         btn_units_project.DataBindings.Clear()
-        btn_units_project.DataBindings.Add(New Binding("Checked", Controller.DisplaySettings, NameOf(Controller.DisplaySettings.Stope_Table_Project_IsProjectUnitsProject), True, DataSourceUpdateMode.OnPropertyChanged))
+        btn_units_project.DataBindings.Add(New Binding("Checked", Controller.DisplaySettings, NameOf(Controller.DisplaySettings.isUnitsProject), True, DataSourceUpdateMode.OnPropertyChanged))
 
         btn_units_columns.DataBindings.Clear()
-        btn_units_columns.DataBindings.Add(New Binding("Checked", Controller.DisplaySettings, NameOf(Controller.DisplaySettings.Stope_Table_Project_IsProjectUnitsColumns), True, DataSourceUpdateMode.OnPropertyChanged))
+        btn_units_columns.DataBindings.Add(New Binding("Checked", Controller.DisplaySettings, NameOf(Controller.DisplaySettings.isUnitsColumnSpecific), True, DataSourceUpdateMode.OnPropertyChanged))
 
         btn_trailing_zeros.DataBindings.Clear()
-        btn_trailing_zeros.DataBindings.Add(New Binding("Checked", Controller.DisplaySettings, NameOf(Controller.DisplaySettings.Stope_Table_ShowTrailingZeros), True, DataSourceUpdateMode.OnPropertyChanged))
+        btn_trailing_zeros.DataBindings.Add(New Binding("Checked", Controller.DisplaySettings, NameOf(Controller.DisplaySettings.ShowTrailingZeros), True, DataSourceUpdateMode.OnPropertyChanged))
 
         SuperGridControl1.DataBindings.Clear()
-        ' Metric display is tied to the same setting that checks the metric unit button.
-        SuperGridControl1.DataBindings.Add(New Binding(NameOf(SuperGridControl1.UseMetric), Controller.DisplaySettings, NameOf(Controller.DisplaySettings.Stope_Table_Project_IsProjectUnitsMetric), True, DataSourceUpdateMode.OnPropertyChanged))
-        SuperGridControl1.DataBindings.Add(New Binding(NameOf(SuperGridControl1.DisplayTrailingZeros), Controller.DisplaySettings, NameOf(Controller.DisplaySettings.Stope_Table_ShowTrailingZeros), True, DataSourceUpdateMode.OnPropertyChanged))
+        ' The grid's unit system is the setting the unit buttons check (project, metric, imperial, per column).
+        SuperGridControl1.DataBindings.Add(New Binding(NameOf(SuperGridControl1.Units), Controller.DisplaySettings, NameOf(Controller.DisplaySettings.Units), True, DataSourceUpdateMode.OnPropertyChanged))
+        SuperGridControl1.DataBindings.Add(New Binding(NameOf(SuperGridControl1.DisplayTrailingZeros), Controller.DisplaySettings, NameOf(Controller.DisplaySettings.ShowTrailingZeros), True, DataSourceUpdateMode.OnPropertyChanged))
         SuperGridControl1.DataBindings.Add(New Binding(NameOf(SuperGridControl1.DisplayedDigits), Controller.DisplaySettings, NameOf(Controller.DisplaySettings.NumDecimalDigits), True, DataSourceUpdateMode.OnPropertyChanged))
-        SuperGridControl1.DataBindings.Add(New Binding(NameOf(SuperGridControl1.isProjectMetric), _settings.ActiveProject, NameOf(_settings.ActiveProject.Settings_Units_IsProjectUnitsMetric), True, DataSourceUpdateMode.OnPropertyChanged))
+        SuperGridControl1.DataBindings.Add(New Binding(NameOf(SuperGridControl1.isProjectMetric), _settings.ActiveProject, NameOf(_settings.ActiveProject.Metric), True, DataSourceUpdateMode.OnPropertyChanged))
 
         ' This clears every binding on the control itself, not only the ones added below.
         DataBindings.Clear()
         ' The PI_ constants are used here as property names. Each must match its property exactly,
         ' so renaming a property without its constant breaks the binding.
-        Me.DataBindings.Add(New Binding(PI_COLUMN_BURDEN_NEXT_UNIT, Controller.DisplaySettings, NameOf(Controller.DisplaySettings.Stope_Layout_Grid_Burden_Next_Unit), True, DataSourceUpdateMode.OnPropertyChanged))
-        Me.DataBindings.Add(New Binding(PI_COLUMN_BURDEN_PREVIOUS_UNIT, Controller.DisplaySettings, NameOf(Controller.DisplaySettings.Stope_Layout_Grid_Burden_Prev_Unit), True, DataSourceUpdateMode.OnPropertyChanged))
-        Me.DataBindings.Add(New Binding(PI_COLUMN_DIST_START_UNIT, Controller.DisplaySettings, NameOf(Controller.DisplaySettings.Stope_Layout_Grid_Dist_Start_Unit), True, DataSourceUpdateMode.OnPropertyChanged))
-        Me.DataBindings.Add(New Binding(PI_COLUMN_DIST_END_UNIT, Controller.DisplaySettings, NameOf(Controller.DisplaySettings.Stope_Layout_Grid_Dist_End_Unit), True, DataSourceUpdateMode.OnPropertyChanged))
-        Me.DataBindings.Add(New Binding(PI_COLUMN_BURDEN_NEXT_VISIBLE, Controller.DisplaySettings, NameOf(Controller.DisplaySettings.Stope_Layout_Grid_Burden_Next_Visible), True, DataSourceUpdateMode.OnPropertyChanged))
-        Me.DataBindings.Add(New Binding(PI_COLUMN_BURDEN_PREVIOUS_VISIBLE, Controller.DisplaySettings, NameOf(Controller.DisplaySettings.Stope_Layout_Grid_Burden_Prev_Visible), True, DataSourceUpdateMode.OnPropertyChanged))
-        Me.DataBindings.Add(New Binding(PI_COLUMN_DIST_START_VISIBLE, Controller.DisplaySettings, NameOf(Controller.DisplaySettings.Stope_Layout_Grid_Dist_Start_Visible), True, DataSourceUpdateMode.OnPropertyChanged))
-        Me.DataBindings.Add(New Binding(PI_COLUMN_DIST_END_VISIBLE, Controller.DisplaySettings, NameOf(Controller.DisplaySettings.Stope_Layout_Grid_Dist_End_Visible), True, DataSourceUpdateMode.OnPropertyChanged))
+        Me.DataBindings.Add(New Binding(PI_COLUMN_BURDEN_NEXT_UNIT, Controller.DisplaySettings, NameOf(Controller.DisplaySettings.ColumnBurdenNextUnit), True, DataSourceUpdateMode.OnPropertyChanged))
+        Me.DataBindings.Add(New Binding(PI_COLUMN_BURDEN_PREVIOUS_UNIT, Controller.DisplaySettings, NameOf(Controller.DisplaySettings.ColumnBurdenPreviousUnit), True, DataSourceUpdateMode.OnPropertyChanged))
+        Me.DataBindings.Add(New Binding(PI_COLUMN_DIST_START_UNIT, Controller.DisplaySettings, NameOf(Controller.DisplaySettings.ColumnDistanceStartReferenceLineUnit), True, DataSourceUpdateMode.OnPropertyChanged))
+        Me.DataBindings.Add(New Binding(PI_COLUMN_DIST_END_UNIT, Controller.DisplaySettings, NameOf(Controller.DisplaySettings.ColumnDistanceEndReferenceLineUnit), True, DataSourceUpdateMode.OnPropertyChanged))
+        Me.DataBindings.Add(New Binding(PI_COLUMN_BURDEN_NEXT_VISIBLE, Controller.DisplaySettings, NameOf(Controller.DisplaySettings.ShowBurdenNextColumn), True, DataSourceUpdateMode.OnPropertyChanged))
+        Me.DataBindings.Add(New Binding(PI_COLUMN_BURDEN_PREVIOUS_VISIBLE, Controller.DisplaySettings, NameOf(Controller.DisplaySettings.ShowBurdenPreviousColumn), True, DataSourceUpdateMode.OnPropertyChanged))
+        Me.DataBindings.Add(New Binding(PI_COLUMN_DIST_START_VISIBLE, Controller.DisplaySettings, NameOf(Controller.DisplaySettings.ShowDistanceStartReferenceLineColumn), True, DataSourceUpdateMode.OnPropertyChanged))
+        Me.DataBindings.Add(New Binding(PI_COLUMN_DIST_END_VISIBLE, Controller.DisplaySettings, NameOf(Controller.DisplaySettings.ShowDistanceEndReferenceLineColumn), True, DataSourceUpdateMode.OnPropertyChanged))
     End Sub
 
     Private Sub SuperGridControl1_SelectionChanged(sender As Object, e As EventArgs) Handles SuperGridControl1.SelectionChanged
@@ -468,7 +478,7 @@ Public Class StopeLayoutGrid
     ''' </summary>
     Private Sub InteractionObject_DrillPropertyChanged(a As Object, b As ComponentModel.PropertyChangedEventArgs)
         Select Case (b.PropertyName)
-            Case NameOf(IDrill.DumpAngularConvention)
+            Case NameOf(UUBase.Common.Core.DrillRig.DumpAngularConvention)
                 UpdateDumpAngleSettings()
         End Select
     End Sub

@@ -37,6 +37,21 @@ Public Class StopeLayoutGrid_BindingRow : Implements ComponentModel.INotifyPrope
 
   Public ReadOnly Property AssociatedRingEntity As RingEntity
 
+  ''' <summary>
+  ''' The row of a ring: it follows the ring entity (and its ring's Id for the name) and shows its
+  ''' current name, azimuth and dump; the controller fills the order, burdens and distances.
+  ''' </summary>
+  Public Sub New(ringEntity As RingEntity)
+    AssociatedRingEntity = ringEntity
+    If ringEntity Is Nothing Then Return
+    AddHandler ringEntity.PropertyChanged, AddressOf OnRingEntityChanged
+    _ringdot_ring = ringEntity.Ring
+    If _ringdot_ring IsNot Nothing Then AddHandler _ringdot_ring.PropertyChanged, AddressOf OnRingChanged
+    UpdateNameValue(ringEntity.Id)
+    UpdateAzimuthValue(ringEntity.Azimuth)
+    UpdateDumpValue(ringEntity.Dump)
+  End Sub
+
 
   ''' <summary>
   ''' These PI_ constants are literal copies of the property names and must be changed together with

@@ -112,6 +112,42 @@ Public Class StopeLayoutGrid_ContextMenu
     End Property
 
 
+    ''' <summary>
+    ''' The menu of the stope layout grid for its next/previous burden, azimuth and dump columns:
+    ''' copy, the four column edits, add a ring before/after, delete and merge rings. allowEdit is
+    ''' the grid's AllowEdit at creation (Popup hides the editing items without it).
+    ''' </summary>
+    Public Sub New(nextBurdenColumn As GridColumn, previousBurdenColumn As GridColumn, azimuthColumn As GridColumn, dumpColumn As GridColumn, allowEdit As Boolean)
+        _gridColumn1 = nextBurdenColumn
+        _gridColumn2 = previousBurdenColumn
+        _gridColumn3 = azimuthColumn
+        _gridColumn4 = dumpColumn
+        _bAllowEdit = allowEdit
+
+        _cellCopy = New DevComponents.DotNetBar.ButtonItem(String.Empty, My.Resources.UI_Strings.str_Copy)
+        _EditNextBurdens = New DevComponents.DotNetBar.ButtonItem(String.Empty, My.Resources.UI_Strings.str_Edit_Burden_Next) With {.BeginGroup = True}
+        _EditPreviousBurdens = New DevComponents.DotNetBar.ButtonItem(String.Empty, My.Resources.UI_Strings.str_Edit_Burden_Previous)
+        _EditAzimuthAngles = New DevComponents.DotNetBar.ButtonItem(String.Empty, My.Resources.UI_Strings.str_Edit_Azimuths)
+        _EditDumpAngles = New DevComponents.DotNetBar.ButtonItem(String.Empty, My.Resources.UI_Strings.str_Edit_Dump_Angle)
+        _addRingBefore = New DevComponents.DotNetBar.ButtonItem(String.Empty, My.Resources.UI_Strings.str_Add_Ring_Before) With {.BeginGroup = True}
+        _addRingAfter = New DevComponents.DotNetBar.ButtonItem(String.Empty, My.Resources.UI_Strings.str_Add_Ring_After)
+        _deleteRings = New DevComponents.DotNetBar.ButtonItem(String.Empty, My.Resources.UI_Strings.str_Delete_Ring)
+        _mergeRings = New DevComponents.DotNetBar.ButtonItem(String.Empty, My.Resources.UI_Strings.str_MergeRings)
+
+        AddHandler _cellCopy.Click, AddressOf _cellCopy_Click
+        AddHandler _EditNextBurdens.Click, AddressOf _EditNextBurdens_Click
+        AddHandler _EditPreviousBurdens.Click, AddressOf _EditPreviousBurdens_Click
+        AddHandler _EditAzimuthAngles.Click, AddressOf _EditAzimuthAngles_Click
+        AddHandler _EditDumpAngles.Click, AddressOf _EditDumpAngles_Click
+        AddHandler _addRingBefore.Click, AddressOf _addRingBefore_click
+        AddHandler _addRingAfter.Click, AddressOf _addRingAfter_click
+        AddHandler _deleteRings.Click, AddressOf _deleteRings_click
+        AddHandler _mergeRings.Click, AddressOf _mergeRings_click
+
+        SubItems.AddRange({_cellCopy, _EditNextBurdens, _EditPreviousBurdens, _EditAzimuthAngles, _EditDumpAngles,
+                           _addRingBefore, _addRingAfter, _deleteRings, _mergeRings})
+    End Sub
+
     Public Overrides Sub Popup(p As Point, grid_panel As GridPanel)
         ' Example: Simple visibility control based on selection:
         ' Here we disable certain menu items if a row is not selected. Note that this code

@@ -2,6 +2,18 @@ Public Class StopeLayoutGrid_Settings_Form
 
     Dim settingsHost As StopeLayoutGrid_Settings
 
+    ''' <summary>
+    ''' The options window of the stope layout grid for the settings given (the project's, or the
+    ''' defaults); save/reset/delete move them to and from the stored defaults.
+    ''' </summary>
+    Public Sub New(global_settings As GlobalSettings, settings As StopeLayoutGrid_Settings)
+        MyBase.New(global_settings)
+        InitializeComponent()
+        settingsHost = settings
+        _subSections.Add(New StopeLayoutGrid_Settings_Section(global_settings, settings))
+        AddControls()
+    End Sub
+
     Private Sub save_to_base_btn_Click(sender As Object, e As EventArgs) Handles btn_save_to_defaults.Click
         ' Clicks do nothing until both _global and settingsHost are set.
         If _global Is Nothing Then Exit Sub

@@ -8,6 +8,19 @@ Partial Public Class StopeLayoutGrid_Settings_Section
     ''' </summary>
     Private _settings As StopeLayoutGrid_Settings
 
+    ''' <summary>
+    ''' The stope layout grid's page for the settings given: table units, the unit of each distance
+    ''' column, which columns show, digits and trailing zeros.
+    ''' </summary>
+    Public Sub New(global_settings As GlobalSettings, settings As StopeLayoutGrid_Settings)
+        MyBase.New(global_settings, settings)
+        InitializeComponent()
+        _settings = settings
+        BuildService()
+        BuildFields()
+        AddHandler _settings.PropertyChanged, AddressOf _settings_PropertyChanged
+    End Sub
+
     Private Sub BuildService()
         cbo_table_units.Initialize(GetType(CalteNor.AwesomeGridEnumerations.GridUnits), _settings.Units, 0)
         ' The stored unit is cast to Length.Unit so the combo starts on the matching entry. The
@@ -37,19 +50,19 @@ Partial Public Class StopeLayoutGrid_Settings_Section
 
         ii_decimal_digits.DataBindings.Clear()
 
-        ii_decimal_digits.DataBindings.Add(New Binding("Value", _settings, "DecimalDigits", True, DataSourceUpdateMode.OnPropertyChanged))
+        ii_decimal_digits.DataBindings.Add(New Binding("Value", _settings, NameOf(StopeLayoutGrid_Settings.NumDecimalDigits), True, DataSourceUpdateMode.OnPropertyChanged))
         chk_show_burden_next.DataBindings.Clear()
 
-        chk_show_burden_next.DataBindings.Add(New Binding("Checked", _settings, "ShowBurden", True, DataSourceUpdateMode.OnPropertyChanged))
+        chk_show_burden_next.DataBindings.Add(New Binding("Checked", _settings, NameOf(StopeLayoutGrid_Settings.ShowBurdenNextColumn), True, DataSourceUpdateMode.OnPropertyChanged))
 
         chk_show_burden_previous.DataBindings.Clear()
-        chk_show_burden_previous.DataBindings.Add(New Binding("Checked", _settings, "ShowBurdenPrevious", True, DataSourceUpdateMode.OnPropertyChanged))
+        chk_show_burden_previous.DataBindings.Add(New Binding("Checked", _settings, NameOf(StopeLayoutGrid_Settings.ShowBurdenPreviousColumn), True, DataSourceUpdateMode.OnPropertyChanged))
 
         chk_show_dis_start.DataBindings.Clear()
-        chk_show_dis_start.DataBindings.Add(New Binding("Checked", _settings, "ShowDistanceStart", True, DataSourceUpdateMode.OnPropertyChanged))
+        chk_show_dis_start.DataBindings.Add(New Binding("Checked", _settings, NameOf(StopeLayoutGrid_Settings.ShowDistanceStartReferenceLineColumn), True, DataSourceUpdateMode.OnPropertyChanged))
 
         chk_show_dist_end.DataBindings.Clear()
-        chk_show_dist_end.DataBindings.Add(New Binding("Checked", _settings, "ShowDistanceEnd", True, DataSourceUpdateMode.OnPropertyChanged))
+        chk_show_dist_end.DataBindings.Add(New Binding("Checked", _settings, NameOf(StopeLayoutGrid_Settings.ShowDistanceEndReferenceLineColumn), True, DataSourceUpdateMode.OnPropertyChanged))
     End Sub
 
     ''' <summary>

@@ -4,6 +4,16 @@ Imports CalteNor
 Public Class SurveyedHolesManualImportGridSettingsSection
     Private WithEvents _settings As SurveyedHolesManualImportGridSettings
 
+    ''' <summary>The manual survey grid's page: units, digits, trailing zeros and the error thresholds.</summary>
+    Public Sub New(global_settings As GlobalSettings, settings As SurveyedHolesManualImportGridSettings)
+        MyBase.New(global_settings, settings)
+        InitializeComponent()
+        _settings = settings
+        Set_Tabs_Tag_For_Jump_To_Method()
+        Initialize_UI()
+        Databind_Controls()
+    End Sub
+
 
     Private Sub _settings_PropertyChanged(sender As Object, e As ComponentModel.PropertyChangedEventArgs) Handles _settings.PropertyChanged
 
@@ -61,16 +71,16 @@ Public Class SurveyedHolesManualImportGridSettingsSection
     Private Sub Databind_Controls()
         ''Error Thresholds
         Call Me.dui_collar_error_threshhold.DataBindings.Clear()
-        If Not Me._settings Is Nothing Then Me.dui_collar_error_threshhold.DataBindings.Add(New System.Windows.Forms.Binding("DoubleEngineeringUnitValue", Me._settings.ErrorThresholdSettings, "CollarError", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        If Not Me._settings Is Nothing Then Me.dui_collar_error_threshhold.DataBindings.Add(New System.Windows.Forms.Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Me._settings.ErrorThresholdSettings, "CollarError", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
 
         Call Me.dui_toe_error_threshhold.DataBindings.Clear()
-        If Not Me._settings Is Nothing Then Me.dui_toe_error_threshhold.DataBindings.Add(New System.Windows.Forms.Binding("DoubleEngineeringUnitValue", Me._settings.ErrorThresholdSettings, "ToeError", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        If Not Me._settings Is Nothing Then Me.dui_toe_error_threshhold.DataBindings.Add(New System.Windows.Forms.Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Me._settings.ErrorThresholdSettings, "ToeError", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
 
         Call Me.dui_length_error_threshhold.DataBindings.Clear()
-        If Not Me._settings Is Nothing Then Me.dui_length_error_threshhold.DataBindings.Add(New System.Windows.Forms.Binding("DoubleEngineeringUnitValue", Me._settings.ErrorThresholdSettings, "LengthError", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        If Not Me._settings Is Nothing Then Me.dui_length_error_threshhold.DataBindings.Add(New System.Windows.Forms.Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Me._settings.ErrorThresholdSettings, "LengthError", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
 
         Call Me.dui_rotation_error_threshhold.DataBindings.Clear()
-        If Not Me._settings Is Nothing Then Me.dui_rotation_error_threshhold.DataBindings.Add(New System.Windows.Forms.Binding("DoubleEngineeringUnitValue", Me._settings.ErrorThresholdSettings, "RotationError", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        If Not Me._settings Is Nothing Then Me.dui_rotation_error_threshhold.DataBindings.Add(New System.Windows.Forms.Binding(CalteNor.DoubleUnitInput3.PI_BASE_VALUE, Me._settings.ErrorThresholdSettings, "RotationError", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
 
         Call Me.ii_sig_digits.DataBindings.Clear()
         If Not Me._settings Is Nothing Then Me.ii_sig_digits.DataBindings.Add(New System.Windows.Forms.Binding("Value", Me._settings, "NumDecimalDigits", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))

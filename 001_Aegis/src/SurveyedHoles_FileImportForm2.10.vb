@@ -73,7 +73,7 @@ Partial Public Class SurveyedHoles_FileImportForm2
                         If _rowChecker = True Then
                             ' The grids are refreshed only after the binding has been created.
                             If _bindingIsCreated Then
-                                RefreshRingHoleBinding()
+                                RefreshBinding()
                             End If
                         End If
                     End If
@@ -191,14 +191,14 @@ Partial Public Class SurveyedHoles_FileImportForm2
                     If _isIredesXml = False OrElse (_isIredesXml AndAlso ringMatch.PlannedRing IsNot Nothing) Then
 
                         For Each surveyedHole As Hole In ringMatch.SurveyedRing.Ring.Holes
-                            Me.CadViewport.CADPaths.AddRange(Me.GetRingMatchLinearPaths(surveyedHole))
+                            Me.CadViewport.CADPaths.AddRange(Me.DrawHole(surveyedHole))
                         Next
                     End If
                 End If
 
                 If ringMatch.PlannedRing IsNot Nothing Then
                     For Each HoleRingB As Hole In ringMatch.PlannedRing.Ring.Holes
-                        Me.CadViewport.CADPaths.AddRange(Me.GetRingMatchLinearPaths(HoleRingB))
+                        Me.CadViewport.CADPaths.AddRange(Me.DrawHole(HoleRingB))
                     Next
                 End If
             End If
@@ -207,7 +207,7 @@ Partial Public Class SurveyedHoles_FileImportForm2
                 ' Draws the other set-B holes that are not already in this surveyed ring.
                 Dim HolesFromRingBToDisplay = _holesFromRingB.Where(Function(h) ringMatch.SurveyedRing.Ring.Holes.Contains(h) = False)   'holes collection.
                 For Each item In HolesFromRingBToDisplay
-                    Dim LinearPaths = Me.GetRingMatchLinearPaths(item)
+                    Dim LinearPaths = Me.DrawHole(item)
                     If LinearPaths.Count > 0 Then
                         Me.CadViewport.CADPaths.AddRange(LinearPaths)
                     End If
@@ -216,7 +216,7 @@ Partial Public Class SurveyedHoles_FileImportForm2
         Next
 
         ' The viewport is updated once, after all paths have been added.
-        UpdateCadViewport()
+        CadViewport.Invalidate()
     End Sub
 
     ''' <summary>

@@ -424,4 +424,76 @@ Partial Public Class SurveyedHoles_FileImportForm2 : Inherits ChildFormSuperClas
 #End Region
 
 
+
+#Region "Initial matching"
+
+    ''' <summary>
+    ''' Pairs each surveyed ring with the planned ring of the same ID (SurveyedHoles_Matcher; in
+    ''' open-hole mode the planned side is the mirrored set), and inside a pair each surveyed hole
+    ''' with the planned hole of the same ID. What finds no partner gets a one-sided match: planned
+    ''' rings nobody surveyed come last. The hole matches of each ring match are kept in
+    ''' _RingMatchStates.
+    ''' </summary>
+    Private Sub RunInitialMatching()
+        _RingMatches = New StromaBindingList(Of Aegis.SureveyedHoles.RingMatch)
+        _RingMatchStates = New Dictionary(Of Aegis.SureveyedHoles.RingMatch, StromaBindingList(Of Aegis.SureveyedHoles.HoleMatch))
+        If _SurveyedRings Is Nothing Then Return
+
+        Dim planned As RingSet = If(_IsOpenhole, _FullPlannedRings, If(_PlannedRings, _FullPlannedRings))
+        Dim matcher As New SurveyedHoles_Matcher()
+        Dim usedPlanned As New HashSet(Of RingEntity)
+
+        For Each surveyed As RingEntity In _SurveyedRings.RingEntities
+            Dim partner As RingEntity = Nothing
+            If planned IsNot Nothing Then partner = matcher.FindMatchingRingEntityIDs(planned, surveyed)
+            If partner IsNot Nothing AndAlso usedPlanned.Contains(partner) Then partner = Nothing
+            If partner IsNot Nothing Then usedPlanned.Add(partner)
+            AddRingMatch(New Aegis.SureveyedHoles.RingMatch(surveyed, partner), matcher)
+        Next
+
+        If planned IsNot Nothing Then
+            For Each plannedRing As RingEntity In planned.RingEntities
+                If usedPlanned.Contains(plannedRing) Then Continue For
+                AddRingMatch(New Aegis.SureveyedHoles.RingMatch(Nothing, plannedRing), matcher)
+            Next
+        End If
+    End Sub
+
+    Private Sub AddRingMatch(match As Aegis.SureveyedHoles.RingMatch, matcher As SurveyedHoles_Matcher)
+        Dim holes As New StromaBindingList(Of Aegis.SureveyedHoles.HoleMatch)
+        Dim plannedHoles As New List(Of Hole)
+        If match.PlannedRing IsNot Nothing AndAlso match.PlannedRing.Ring IsNot Nothing Then plannedHoles.AddRange(match.PlannedRing.Ring.Holes)
+        If match.SurveyedRing IsNot Nothing AndAlso match.SurveyedRing.Ring IsNot Nothing Then
+            For Each surveyedHole As Hole In match.SurveyedRing.Ring.Holes
+                Dim plannedHole As Hole = Nothing
+                If match.PlannedRing IsNot Nothing AndAlso match.PlannedRing.Ring IsNot Nothing Then
+                    plannedHole = matcher.FindMatchingHoleIDs(match.PlannedRing.Ring, surveyedHole)
+                End If
+                If plannedHole IsNot Nothing AndAlso Not plannedHoles.Contains(plannedHole) Then plannedHole = Nothing
+                If plannedHole IsNot Nothing Then plannedHoles.Remove(plannedHole)
+                holes.Add(New Aegis.SureveyedHoles.HoleMatch(surveyedHole, plannedHole))
+            Next
+        End If
+        For Each plannedHole As Hole In plannedHoles
+            holes.Add(New Aegis.SureveyedHoles.HoleMatch(Nothing, plannedHole))
+        Next
+        _RingMatches.Add(match)
+        _RingMatchStates.Add(match, holes)
+    End Sub
+
+    ''' <summary>
+    ''' Shows the ring matches in the ring grid and the hole matches of the first one in the hole
+    ''' grid.
+    ''' </summary>
+    Private Sub PopulateRingMatchBindingList(matches As StromaBindingList(Of Aegis.SureveyedHoles.RingMatch))
+        StromaSuperGrid_Rings.PrimaryGrid.DataSource = matches
+        If matches IsNot Nothing AndAlso matches.Count > 0 AndAlso _RingMatchStates IsNot Nothing AndAlso _RingMatchStates.ContainsKey(matches(0)) Then
+            StromaSuperGrid_Holes.PrimaryGrid.DataSource = _RingMatchStates(matches(0))
+        Else
+            StromaSuperGrid_Holes.PrimaryGrid.DataSource = Nothing
+        End If
+    End Sub
+
+#End Region
+
 End Class

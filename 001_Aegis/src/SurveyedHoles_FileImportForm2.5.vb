@@ -104,7 +104,7 @@ Partial Public Class SurveyedHoles_FileImportForm2
         aoyk()
         If aovw IsNot Nothing Then
             aovz = aovw.Clone()
-            aovz.ID = apay(aovz.ID, aovx, 0)
+            aovz.ID = ExportSurveyPlantoTestNameBuildMaker(aovz.ID, aovx, 0)
             aoyl()
             apan()
         End If
@@ -189,14 +189,14 @@ Partial Public Class SurveyedHoles_FileImportForm2
 
                 For Each hole In aowq.SurveyedRing.Ring.Holes
 
-                    CadViewport.CADPaths.AddRange(apbq(hole))
+                    CadViewport.CADPaths.AddRange(DrawHole(hole))
                 Next
             End If
             If aowq.PlannedRing IsNot Nothing Then
 
                 For Each hole In aowq.PlannedRing.Ring.Holes
 
-                    CadViewport.CADPaths.AddRange(apbq(hole))
+                    CadViewport.CADPaths.AddRange(DrawHole(hole))
                 Next
             End If
         End If

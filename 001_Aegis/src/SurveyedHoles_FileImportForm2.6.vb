@@ -63,6 +63,30 @@ Partial Public Class SurveyedHoles_FileImportForm2
 
 #End Region
 
+    ''' <summary>The surveyed-hole file import, for the active scenario's active ring set.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        Me.New(globalSettings, Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' The surveyed-hole file import for a ring set (Nothing = the active one): its scenario and
+    ''' the ring set are the planned side the surveyed rings are matched to.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, ringSet As RingSet)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        parentProject = globalSettings?.ActiveProject
+        selectedScenario = If(ringSet?.Scenario, parentProject?.ActiveScenario)
+        stopeScenario = selectedScenario
+        selectedStope = If(ringSet, selectedScenario?.ActiveRingSet)
+        HoleLayoutControl1.ControlGlobalSettings = globalSettings
+        AddHandler PropertyChanged, AddressOf OnFormPropertyChanged
+        RefreshScenarios()
+        RefreshStopes()
+        RefreshUnits()
+        RefreshTransformations()
+    End Sub
+
     Private Sub RefreshScenarios()
         ' Selection handlers stay detached while the list is rebuilt, so clearing, adding and
         ' preselecting items never reaches ComboBoxScenario_SelectedValueChanged; the handler is

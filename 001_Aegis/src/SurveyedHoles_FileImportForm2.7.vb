@@ -156,7 +156,7 @@ Partial Public Class SurveyedHoles_FileImportForm2
 
         ' The handler goes on the local column instance. Each call clears the columns and attaches
         ' to a new one.
-        AddHandler RingButtonColumn.OnButtonPressed, AddressOf RingButtonCallback
+        AddHandler RingButtonColumn.OnButtonPressed, AddressOf BtnImportSurveyAdd_Click
     End Sub
     ''' <summary>
     ''' Rebuilds the hole grid columns and title for aRing, which may be Nothing.
@@ -309,10 +309,11 @@ Partial Public Class SurveyedHoles_FileImportForm2
         StromaSuperGrid_Holes.PrimaryGrid.Columns.Add(New DevComponents.DotNetBar.SuperGrid.GridColumn(My.Resources.UI_Strings.str_Breakthrough) With {
             .DataPropertyName = GRID.RingMatch.Scan.Breakthrough,
             .EditorType = GetType(CalteNor.StromaSuperGrid.CellEditor.GenericSwitch),
-            .EditorParams = New Object() {New CalteNor.StromaSuperGrid.CellEditor.GenericSwitch.InputArguments(My.Resources.UI_Strings.str_Yes,
-                                       My.Resources.UI_Strings.str_No,
-                                       Color.LightBlue,
-                                       Color.White)},
+            .EditorParams = New Object() {New CalteNor.StromaSuperGrid.CellEditor.GenericSwitch.InputArguments() With {
+                                       .OnText = My.Resources.UI_Strings.str_Yes,
+                                       .OffText = My.Resources.UI_Strings.str_No,
+                                       .OnColor = Color.LightBlue,
+                                       .OffColor = Color.White}},
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.AllCells,
             .MinimumWidth = 100
         })
@@ -378,10 +379,10 @@ Partial Public Class SurveyedHoles_FileImportForm2
     ''' </summary>
     Private Sub _initialiseStromaSupergrids(ByVal ring As RingMatch)
         'Detach event handlers
-        If RingButton_Import IsNot Nothing Then RemoveHandler RingButton_Import.OnButtonPressed, AddressOf HoleButtonCallback
-        RemoveHandler StromaSuperGrid_Holes.CellValueChanged, AddressOf HoleGrid_CellValueChanged
-        RemoveHandler StromaSuperGrid_Holes.SelectionChanged, AddressOf HoleGrid_OnSelectionChanged
-        RemoveHandler StromaSuperGrid_Holes.GridControl.DataBindingComplete, AddressOf GridDataBindingComplete
+        If RingButton_Import IsNot Nothing Then RemoveHandler RingButton_Import.OnButtonPressed, AddressOf Grid_Rings_CellButtonPressed
+        RemoveHandler StromaSuperGrid_Holes.CellValueChanged, AddressOf Grid_Holes_DataMemberChanged
+        RemoveHandler StromaSuperGrid_Holes.SelectionChanged, AddressOf Grid_Holes_AfterSelect
+        RemoveHandler StromaSuperGrid_Holes.GridControl.DataBindingComplete, AddressOf Grid_Rings_DataBindingComplete
 
         'Set the initial data binding
         If ring IsNot Nothing AndAlso mHoleMatchesByRing.ContainsKey(ring) Then
@@ -403,11 +404,104 @@ Partial Public Class SurveyedHoles_FileImportForm2
         Call _initGridHoleMatches(ring)
 
         'Attach event handlers
-        If RingButton_Import IsNot Nothing Then AddHandler RingButton_Import.OnButtonPressed, AddressOf HoleButtonCallback
-        AddHandler StromaSuperGrid_Holes.CellValueChanged, AddressOf HoleGrid_CellValueChanged
-        AddHandler StromaSuperGrid_Holes.SelectionChanged, AddressOf HoleGrid_OnSelectionChanged
-        AddHandler StromaSuperGrid_Holes.GridControl.DataBindingComplete, AddressOf GridDataBindingComplete 'Subscribe to data updated events
+        If RingButton_Import IsNot Nothing Then AddHandler RingButton_Import.OnButtonPressed, AddressOf Grid_Rings_CellButtonPressed
+        AddHandler StromaSuperGrid_Holes.CellValueChanged, AddressOf Grid_Holes_DataMemberChanged
+        AddHandler StromaSuperGrid_Holes.SelectionChanged, AddressOf Grid_Holes_AfterSelect
+        AddHandler StromaSuperGrid_Holes.GridControl.DataBindingComplete, AddressOf Grid_Rings_DataBindingComplete 'Subscribe to data updated events
     End Sub
+#End Region
+
+#Region "Methods - Grid sorting"
+    ''' <summary>
+    ''' Orders both grids once their columns are in place: rings by distance along the drive
+    ''' (the hidden DistanceToOD column), holes by surveyed hole ID. Sorting a grid whose
+    ''' column is missing (an unmatched ring, an empty hole grid) is skipped.
+    ''' </summary>
+    Private Sub SortAndGroup()
+        SortGridBy(StromaSuperGrid_Rings, GRID.RingMatch.Ring.DistanceToOD)
+        SortGridBy(StromaSuperGrid_Holes, GRID.RingMatch.Scan.SurveyedHoleID)
+    End Sub
+
+    Private Shared Sub SortGridBy(grid As CalteNor.StromaGrid, dataPropertyName As String)
+        If grid Is Nothing Then Return
+        Dim column As DevComponents.DotNetBar.SuperGrid.GridColumn = Nothing
+        For Each c As DevComponents.DotNetBar.SuperGrid.GridColumn In grid.PrimaryGrid.Columns
+            If String.Equals(c.DataPropertyName, dataPropertyName, StringComparison.Ordinal) Then
+                column = c
+                Exit For
+            End If
+        Next
+        If column Is Nothing Then Return
+        grid.PrimaryGrid.SetSort(column, DevComponents.DotNetBar.SuperGrid.SortDirection.Ascending)
+    End Sub
+#End Region
+
+#Region "Grid field names"
+    ''' <summary>
+    ''' DataPropertyName values of the ring and hole grid columns. The ring grid is bound to
+    ''' RingMatch and the hole grid to HoleMatch, so the names that exist there use their property
+    ''' identifiers; the others name the fields of the ring and scan rows shown in the combo
+    ''' droplists.
+    ''' </summary>
+    Private NotInheritable Class GRID
+        Private Sub New()
+        End Sub
+
+        Public NotInheritable Class RingMatch
+            Private Sub New()
+            End Sub
+
+            Public Const IncludeRing As String = Aegis.SureveyedHoles.RingMatch.INCLUDE_RING_PROPERTY_IDENTIFIER
+            Public Const IncludeHole As String = Aegis.SureveyedHoles.HoleMatch.INCLUDE_HOLE_PROPERTY_IDENTIFIER
+            Public Const PlannedRingScans As String = "PlannedRingScans"
+            Public Const SurveyedRingScans As String = "SurveyedRingScans"
+
+            Public NotInheritable Class Ring
+                Private Sub New()
+                End Sub
+
+                Public Const SurveyedRingID As String = Aegis.SureveyedHoles.RingMatch.SURVEYED_RING_ID_PROPERTY_IDENTIFIER
+                Public Const PlannedRingID As String = Aegis.SureveyedHoles.RingMatch.PLANNED_RING_ID_PROPERTY_IDENTIFIER
+                Public Const Version As String = "Version"
+                Public Const SurveyedRing_Level As String = "SurveyedRing_Level"
+                Public Const DistanceToOD As String = "DistanceToOD"
+                Public Const PlannedRing_Dis As String = "PlannedRing_Dis"
+                Public Const PlannedRing_Drilldate As String = "PlannedRing_Drilldate"
+                Public Const PlannedRing_Site As String = "PlannedRing_Site"
+            End Class
+
+            Public NotInheritable Class Scan
+                Private Sub New()
+                End Sub
+
+                Public Const SurveyedHoleID As String = Aegis.SureveyedHoles.HoleMatch.SURVEYED_ID_PROPERTY_IDENTIFIER
+                Public Const PlannedHoleID As String = Aegis.SureveyedHoles.HoleMatch.PLANNED_ID_PROPERTY_IDENTIFIER
+                ' The hole grid shows how far the surveyed hole lies from the planned one.
+                Public Const Collar As String = Aegis.SureveyedHoles.HoleMatch.COLLARDIFFERENCE_PROPERTY_IDENTIFIER
+                Public Const Toe As String = Aegis.SureveyedHoles.HoleMatch.TOEDIFFERENCE_PROPERTY_IDENTIFIER
+                Public Const Length As String = Aegis.SureveyedHoles.HoleMatch.LENGTHDIFFERENCE_PROPERTY_IDENTIFIER
+                Public Const Breakthrough As String = Aegis.SureveyedHoles.HoleMatch.BREAKTHROUGH_PROPERTY_IDENTIFIER
+                Public Const Comments As String = Aegis.SureveyedHoles.HoleMatch.COMMENTS_PROPERTY_IDENTIFIER
+                Public Const Name As String = "Name"
+                Public Const SurveyBit As String = "SurveyBit"
+                Public Const Angle As String = "Angle"
+                Public Const SurveyedRingID As String = "SurveyedRingID"
+                Public Const PlannedRingID As String = "PlannedRingID"
+            End Class
+        End Class
+
+        Public NotInheritable Class RingMatches
+            Private Sub New()
+            End Sub
+
+            Public NotInheritable Class Holes
+                Private Sub New()
+                End Sub
+
+                Public Const Button As String = "Button_Hole"
+            End Class
+        End Class
+    End Class
 #End Region
 
 End Class

@@ -355,4 +355,149 @@ Partial Public Class SurveyedHoles_FileImportForm2
 
 #End Region
 
+
+#Region "Grid helpers"
+
+    ''' <summary>
+    ''' The split button of a ring row is only usable while the row pairs a surveyed with a
+    ''' planned ring; the other rows get read-only button cells. Ring colours are refreshed too.
+    ''' </summary>
+    Private Sub Grid_Rings_UpdateButtons()
+        For Each row As GridRow In StromaSuperGrid_Rings.PrimaryGrid.Rows
+            Dim match = TryCast(row.DataItem, SureveyedHoles.RingMatch)
+            If match Is Nothing Then Continue For
+            For Each cell As GridCell In row.Cells
+                If cell.GridColumn IsNot Nothing AndAlso TypeOf cell.GridColumn Is ColumnButton Then
+                    cell.ReadOnly = match.SurveyedRing Is Nothing OrElse match.PlannedRing Is Nothing
+                End If
+            Next
+        Next
+        applyBackgroundColorsToRings()
+        StromaSuperGrid_Rings.Invalidate()
+    End Sub
+
+    ''' <summary>
+    ''' Same as Grid_Rings_UpdateButtons for the hole grid: only a row holding both a surveyed and
+    ''' a planned hole can be split.
+    ''' </summary>
+    Private Sub Grid_Holes_UpdateButtons()
+        For Each row As GridRow In StromaSuperGrid_Holes.PrimaryGrid.Rows
+            Dim match = TryCast(row.DataItem, SureveyedHoles.HoleMatch)
+            If match Is Nothing Then Continue For
+            For Each cell As GridCell In row.Cells
+                If cell.GridColumn IsNot Nothing AndAlso TypeOf cell.GridColumn Is ColumnButton Then
+                    cell.ReadOnly = match.SurveyedHole Is Nothing OrElse match.PlannedHole Is Nothing
+                End If
+            Next
+        Next
+        StromaSuperGrid_Holes.Invalidate()
+    End Sub
+
+    ''' <summary>
+    ''' Re-colours the hole cells against the error thresholds and shows the warning in the hole
+    ''' grid footer when a cell is over its threshold.
+    ''' </summary>
+    Private Sub StromaSuperGrid_Holes_Validate()
+        applyBackgroundColorsToHoles()
+        Dim message As String = errorMessageForHightlightedIncorrectHoles()
+        Dim footer = TryCast(StromaSuperGrid_Holes.PrimaryGrid.Footer, GridTextRow)
+        If footer IsNot Nothing Then
+            footer.Text = message
+            footer.Visible = Not String.IsNullOrEmpty(message)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Draws the holes of every ring match in the given grid rows (both sides) in the CAD view.
+    ''' </summary>
+    Private Sub Grid_Rings_SelectRows(rows As IEnumerable)
+        CadViewport.CADPaths.Clear()
+        If rows Is Nothing Then Return
+        For Each item As Object In rows
+            Dim row = TryCast(item, GridRow)
+            If row Is Nothing Then Continue For
+            Dim match = TryCast(row.DataItem, SureveyedHoles.RingMatch)
+            If match Is Nothing Then Continue For
+            For Each entity As RingEntity In {match.SurveyedRing, match.PlannedRing}
+                If entity Is Nothing OrElse entity.Ring Is Nothing Then Continue For
+                For Each hole As UUBase.Common.Core.Hole In entity.Ring.Holes
+                    CadViewport.CADPaths.AddRange(DrawHole(hole))
+                Next
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Selects, in the ring layout, the hole of the selected ring that carries the match's ID:
+    ''' the surveyed hole's ID when there is one, otherwise the planned hole's, as
+    ''' SelectResultingRing does for rings.
+    ''' </summary>
+    Private Sub SelectResultingHole(match As SureveyedHoles.HoleMatch)
+        If match Is Nothing Then Return
+        Dim source As UUBase.Common.Core.Hole = If(match.SurveyedHole, match.PlannedHole)
+        If source Is Nothing Then Return
+        Dim ring = HoleLayoutControl1.SelectedRing
+        If ring Is Nothing OrElse ring.Ring Is Nothing Then Return
+        For Each hole As UUBase.Common.Core.Hole In ring.Ring.Holes
+            If String.Equals(hole.Id, source.Id, StringComparison.Ordinal) Then
+                HoleLayoutControl1.SelectedHole = hole
+                Return
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Shows the hole matches of a ring match in the hole grid; an excluded ring shows an empty
+    ''' grid (its matches are kept).
+    ''' </summary>
+    Private Sub Grid_Holes_UpdateResults(match As SureveyedHoles.RingMatch)
+        If match Is Nothing OrElse _validRings_Map Is Nothing OrElse Not _validRings_Map.ContainsKey(match) Then
+            StromaSuperGrid_Holes.PrimaryGrid.DataSource = Nothing
+        ElseIf match.IncludeRing Then
+            StromaSuperGrid_Holes.PrimaryGrid.DataSource = _validRings_Map(match)
+        Else
+            StromaSuperGrid_Holes.PrimaryGrid.DataSource = Nothing
+        End If
+        Grid_Holes_UpdateButtons()
+        StromaSuperGrid_Holes_Validate()
+    End Sub
+
+    ''' <summary>
+    ''' Builds the hole matches of a newly added ring match: holes with the same ID on both sides
+    ''' are paired, the rest get a one-sided match. The list is watched so edits re-validate the
+    ''' grid (ValidRing_OnRemovedItem detaches it again).
+    ''' </summary>
+    Private Sub Grid_Rings_AddResult(match As SureveyedHoles.RingMatch)
+        If match Is Nothing Then Return
+        If _validRings_Map Is Nothing Then _validRings_Map = New Dictionary(Of SureveyedHoles.RingMatch, StromaBindingList(Of SureveyedHoles.HoleMatch))
+        If _validRings_Map.ContainsKey(match) Then Return
+
+        Dim holes As New StromaBindingList(Of SureveyedHoles.HoleMatch)
+        Dim planned As New List(Of UUBase.Common.Core.Hole)
+        If match.PlannedRing IsNot Nothing AndAlso match.PlannedRing.Ring IsNot Nothing Then
+            planned.AddRange(match.PlannedRing.Ring.Holes)
+        End If
+        If match.SurveyedRing IsNot Nothing AndAlso match.SurveyedRing.Ring IsNot Nothing Then
+            For Each surveyed As UUBase.Common.Core.Hole In match.SurveyedRing.Ring.Holes
+                Dim surveyedId As String = surveyed.Id
+                Dim partner = planned.FirstOrDefault(Function(h) String.Equals(h.Id, surveyedId, StringComparison.Ordinal))
+                If partner IsNot Nothing Then planned.Remove(partner)
+                holes.Add(New SureveyedHoles.HoleMatch(surveyed, partner))
+            Next
+        End If
+        For Each rest As UUBase.Common.Core.Hole In planned
+            holes.Add(New SureveyedHoles.HoleMatch(Nothing, rest))
+        Next
+
+        AddHandler holes.ListChanged, AddressOf Validhole_OnListChanged
+        _validRings_Map.Add(match, holes)
+    End Sub
+
+    Private Sub Validhole_OnListChanged(sender As Object, e As ListChangedEventArgs)
+        Grid_Holes_UpdateButtons()
+        StromaSuperGrid_Holes_Validate()
+    End Sub
+
+#End Region
+
 End Class

@@ -49,7 +49,7 @@ Partial Public Class SurveyedHoles_FileImportForm2
         ' Detached while the pane is filled, so any ItemChanged raised during it does not re-enter
         ' this handler. It is re-attached straight after.
         RemoveHandler ringMatchList.ItemChanged, AddressOf RingMatchListPropertyChanged
-        PopulateMatchedEntityPane(changedMatch.PlannedRing, changedMatch.SurveyedRing)
+        ProjectSurveyedRing(changedMatch.PlannedRing, changedMatch.SurveyedRing)
         AddHandler ringMatchList.ItemChanged, AddressOf RingMatchListPropertyChanged
 
         RefreshHolesBinding(changedMatch)
@@ -236,13 +236,13 @@ Partial Public Class SurveyedHoles_FileImportForm2
     End Sub
 
     Private Sub ButtonColorOptions_Click(sender As Object, e As EventArgs) Handles ButtonRingViewSurveyed.Click
-        Dim optionsDialog As New ColourOptions(_global, My.Resources.UI_Strings.str_Surveyed_Hole_Display_Settings, NameOf(My.MySettings.CADSurveyedHoleLineColorNET), NameOf(My.MySettings.CADSurveyedHoleTextColorNET), NameOf(My.MySettings.CADSurveyedHoleFillColorNET))
+        Dim optionsDialog As New ColourOptions(_global, My.Resources.UI_Strings.str_Surveyed_Hole_Display_Settings, NameOf(Theme.SurveyedHoleColor), NameOf(Theme.SurveyedHoleLineStyle), NameOf(Theme.SurveyedHoleScale))
         ' Modeless, so the form stays usable while the colour options are open.
         optionsDialog.Show(Me)
     End Sub
 
     Private Sub ButtonColorOptions_Click2(sender As Object, e As EventArgs)
-        Dim optionsDialog As New ColourOptions(_global, My.Resources.UI_Strings.str_Planned_Hole_Display_Settings, NameOf(My.MySettings.CADPlannedHoleLineColorNET), NameOf(My.MySettings.CADPlannedHoleTextColorNET), NameOf(My.MySettings.CADPlannedHoleFillColorNET))
+        Dim optionsDialog As New ColourOptions(_global, My.Resources.UI_Strings.str_Planned_Hole_Display_Settings, NameOf(Theme.HoleColor), NameOf(Theme.HoleLineStyle), NameOf(Theme.HoleScale))
         optionsDialog.Show(Me)
     End Sub
 

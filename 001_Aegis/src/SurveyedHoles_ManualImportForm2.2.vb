@@ -30,6 +30,34 @@ Partial Public Class SurveyedHoles_ManualImportForm2
 
 #End Region
 
+    ''' <summary>
+    ''' Manual entry of surveyed holes, into a copy of the active scenario; ringSet is the ring set
+    ''' chosen at opening (its copy in the new scenario is selected once the form is shown).
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, ringSet As RingSet)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _collarHolePool = New List(Of AegisMesh)
+        _lengthHolePool = New List(Of AegisMesh)
+        _rotationHoleMeshPool = New List(Of AegisMesh)
+        _collarAndLengthHolePool = New List(Of AegisMesh)
+        Controller.GlobalSettings = globalSettings
+        HoleLayoutControl1.ControlGlobalSettings = globalSettings
+        populate_scenarioslist()
+
+        AddHandler Shown, AddressOf SurveyedHoles_ManualImportForm_Shown
+        AddHandler Shown, Sub(sender, e)
+                              If ringSet Is Nothing OrElse Controller.NewScenario Is Nothing Then Return
+                              Dim copy = Controller.NewScenario.RingSets.FirstOrDefault(Function(r) r.ID = ringSet.ID)
+                              If copy IsNot Nothing Then Controller.SourceRingSet = copy
+                          End Sub
+        AddHandler FormClosing, AddressOf SurveyedHoles_ManualImportForm_FormClosing
+        AddHandler HelpButtonClicked, AddressOf SurveyedHoles_ManualImportForm_Closing
+        AddHandler okButton.Click, AddressOf OkButton_Click
+        AddHandler HoleLayoutControl1.PropertyChanged, AddressOf catch_hole_selected
+        AddHandler CadViewport.HandleCreated, AddressOf cad_viewport_control_handle_created
+    End Sub
+
 
     ''' <summary>
     ''' The controller is created on first access, and its three handlers are attached only then.

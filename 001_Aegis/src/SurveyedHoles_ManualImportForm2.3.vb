@@ -286,12 +286,12 @@ Partial Public Class SurveyedHoles_ManualImportForm2
     End Sub
 
     Private Sub MenuItemSurveyedDisplaySettings_Click(sender As Object, e As System.EventArgs)
-        Dim tag_type_form As ColourOptions = New ColourOptions(_global, My.Resources.UI_Strings.str_Surveyed_Hole_Display_Settings, Common.Settings_DisplayOptions.CADColourSurveyedHole, "Hole_Sub_Settings", Common.Settings_DisplayOptions.SelectedSettingDisplayString)
+        Dim tag_type_form As ColourOptions = New ColourOptions(_global, My.Resources.UI_Strings.str_Surveyed_Hole_Display_Settings, NameOf(Theme.SurveyedHoleColor), NameOf(Theme.SurveyedHoleLineStyle), NameOf(Theme.SurveyedHoleScale))
         tag_type_form.Show(Me)
     End Sub
 
     Private Sub MenuItemPlannedDisplaySettings_Click(sender As Object, e As System.EventArgs) Handles ButtonRingViewPlanned.Click
-        Dim tag_type_form As ColourOptions = New ColourOptions(_global, My.Resources.UI_Strings.str_Planned_Hole_Display_Settings, Common.Settings_DisplayOptions.CADColourS0PlanHole, "Hole_Sub_Settings", Common.Settings_DisplayOptions.SelectedSettingDisplayString)
+        Dim tag_type_form As ColourOptions = New ColourOptions(_global, My.Resources.UI_Strings.str_Planned_Hole_Display_Settings, NameOf(Theme.HoleColor), NameOf(Theme.HoleLineStyle), NameOf(Theme.HoleScale))
         tag_type_form.Show(Me)
     End Sub
 
@@ -303,7 +303,7 @@ Partial Public Class SurveyedHoles_ManualImportForm2
 
     Private Sub ButtonPlannedOverlaySettings_Click(sender As Object, e As System.EventArgs) Handles ButtonPlannedOverlaySettings.Click
         Dim tag_type_form As HoleOverlayOptions
-        tag_type_form = New HoleOverlayOptions(_global, Common.Settings_DisplayOptions.Current, My.Resources.UI_Strings.str_Planned_Hole_Overlay_Settings)
+        tag_type_form = New HoleOverlayOptions(_global, NameOf(My.MySettings.PlannedHoleOverlayLineColor), My.Resources.UI_Strings.str_Planned_Hole_Overlay_Settings)
         ' Modal, unlike the other settings windows, so the overlay settings are closed before the
         ' form is used again.
         tag_type_form.ShowDialog(Me)

@@ -4,6 +4,13 @@ Public Class SurveyedHoles_PropertiesForm
     Implements INotifyPropertyChanged
 
     Private _BindingList As BindingList(Of SurveyedHoleData)
+
+    ''' <summary>The surveyed-hole imports of the active ring set.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        Activeringset = globalSettings?.ActiveProject?.ActiveScenario?.ActiveRingSet
+    End Sub
     Public Const ACTIVERINGSET_PROPERTY_IDENTIFIER As String = "Activeringset"
     Private _Activeringset As RingSet
     Public Property Activeringset As RingSet

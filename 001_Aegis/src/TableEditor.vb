@@ -17,7 +17,39 @@ Public Class TableEditor
 
 #End Region
 
+    ''' <summary>
+    ''' The editor of an editable report table: the grid shows the item's cells and every edit goes
+    ''' straight into the item; a copy of the table is kept to put back unless OK closes it.
+    ''' </summary>
+    Public Sub New(item As EditableTableItem)
+        MyBase.New()
+        InitializeComponent()
+        _sourceElement = item
+        If item.TableData IsNot Nothing Then
+            _tableData = item.TableData.Select(Function(r) If(r Is Nothing, Nothing, CType(r.Clone(), String()))).ToArray()
+            If item.TableData.Length > 0 Then LoadTableIntoGrid(item.TableData)
+        End If
+        AddHandler FormClosed, AddressOf TableEditor_FormClosed
+        AddHandler HelpButtonClicked, AddressOf esql_HelpRequested
+    End Sub
+
 #Region "Private methods"
+    ''' <summary>One grid column per cell of the longest row, one grid row per table row.</summary>
+    Private Sub LoadTableIntoGrid(table As String()())
+        Dim columnCount = table.Max(Function(r) If(r Is Nothing, 0, r.Length))
+        For i As Integer = 1 To columnCount
+            StromaGrid1.PrimaryGrid.Columns.Add(New GridColumn With {.MinimumWidth = 50, .AutoSizeMode = ColumnAutoSizeMode.Fill,
+                                                                    .ResizeMode = ColumnResizeMode.None, .AllowEdit = True})
+        Next
+        For Each r In table
+            Dim values(columnCount - 1) As Object
+            For i As Integer = 0 To columnCount - 1
+                values(i) = If(r IsNot Nothing AndAlso i < r.Length, r(i), String.Empty)
+            Next
+            StromaGrid1.PrimaryGrid.Rows.Add(New GridRow(values))
+        Next
+    End Sub
+
     Private Sub TableEditor_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs)
         _sourceElement = Nothing
     End Sub

@@ -240,6 +240,19 @@ Public Class TestAbstractCompoundCommandForm
         Private _command_1 As TestCommand1
         Private _command_2 As TestCommand2
 
+        ''' <summary>
+        ''' Command 1 writes decimalValue into result, command 2 then multiplies it. The flags pick
+        ''' the failure being tested: execute failures are raised by command 2 (so command 1 has to
+        ''' be rolled back), undo failures by command 1 (undone last).
+        ''' </summary>
+        Public Sub New(multiplicationFactor As Double, decimalValue As Double, result As CreateAUCCNumberAndConductorsAtPositionCommand,
+                       undoFailsButCancels As Boolean, executeFailsButCancels As Boolean, bothFailAndCancel As Boolean,
+                       undoFailsButDoesNotCancel As Boolean)
+            _command_1 = New TestCommand1(result, decimalValue, False, undoFailsButCancels OrElse bothFailAndCancel OrElse undoFailsButDoesNotCancel)
+            _command_2 = New TestCommand2(result, multiplicationFactor, executeFailsButCancels OrElse bothFailAndCancel, False)
+            Commands = New Queue(Of AbstractUndoableCommand)({_command_1, _command_2})
+        End Sub
+
         Public Overrides ReadOnly Property CommandName As String
             Get
                 Return "Compound Test Command"
@@ -283,6 +296,13 @@ Public Class TestAbstractCompoundCommandForm
         Private _throw_exception As Boolean
         Private _do_not_undo As Boolean
         Private _command_target_value As Double
+
+        Public Sub New(commandObject As CreateAUCCNumberAndConductorsAtPositionCommand, targetValue As Double, throwException As Boolean, doNotUndo As Boolean)
+            _command_object = commandObject
+            _command_target_value = targetValue
+            _throw_exception = throwException
+            _do_not_undo = doNotUndo
+        End Sub
         Private _command_object As CreateAUCCNumberAndConductorsAtPositionCommand
         Private _state_backup As Double 'Backup variable used to track the value of a private field associated to a UUBaseObject
 
@@ -363,6 +383,13 @@ Public Class TestAbstractCompoundCommandForm
         Private _throw_exception As Boolean
         Private _throw_undo_exception As Boolean
         Private _multiplication_factor As Double
+
+        Public Sub New(commandObject As CreateAUCCNumberAndConductorsAtPositionCommand, multiplicationFactor As Double, throwException As Boolean, throwUndoException As Boolean)
+            _command_object = commandObject
+            _multiplication_factor = multiplicationFactor
+            _throw_exception = throwException
+            _throw_undo_exception = throwUndoException
+        End Sub
         Private _command_object As CreateAUCCNumberAndConductorsAtPositionCommand
         Private _state_backup As Double
 

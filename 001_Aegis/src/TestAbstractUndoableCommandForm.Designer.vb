@@ -253,7 +253,7 @@ Partial Class TestAbstractUndoableCommandForm
     Friend WithEvents dui_input As CalteNor.DoubleUnitInput3
     Friend WithEvents LabelX1 As LabelX
     Friend WithEvents ProgressBarWithStatus1 As CalteNor.ProgressBarWithStatus
-    Friend WithEvents Line1 As Controls.Line
+    Friend WithEvents Line1 As DevComponents.DotNetBar.Controls.Line
     Friend WithEvents btn_stop As ButtonX
     Friend WithEvents btn_apply As ButtonX
     Friend WithEvents btn_cancel As ButtonX

@@ -17,6 +17,16 @@ Partial Public Class TimingManager
 #End Region
 
 #Region "Initialization"
+    ''' <summary>Timing of the active scenario's blasts; a backup of them is kept so that a cancel reverts the edits.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        ActiveScenario = globalSettings.ActiveProject.ActiveScenario
+        ActiveRingset = ActiveScenario.ActiveRingSet
+        ScenarioBackUp = New ScenarioBlastsBackup(ActiveScenario)
+        Setup()
+    End Sub
+
     ''' <summary>
     ''' Requires _global and its ActiveProject. Steps run in order: settings first, then the shared
     ''' interaction object, then bindings that depend on both.

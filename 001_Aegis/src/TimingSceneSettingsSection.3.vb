@@ -98,7 +98,7 @@ Partial Public Class TimingSceneSettingsSection
         dui_enabled_hole_color_opacity.DataBindings.Clear()
         ' IsInputReadOnly is the negation of ActiveHolesDisplayMode, so the opacity value can be
         ' edited only while that mode is on.
-        If Settings IsNot Nothing Then dui_enabled_hole_color_opacity.DataBindings.Add(New NegateBinding("IsInputReadOnly", Settings.HoleDrawingSettings, "ActiveHolesDisplayMode"))
+        If Settings IsNot Nothing Then dui_enabled_hole_color_opacity.DataBindings.Add(New NegateBinding("IsInputReadOnly", Settings.HoleDrawingSettings, NameOf(RingsetHolesDisplaySettings.isColorByExplosiveSelected)))
         If Settings IsNot Nothing Then dui_enabled_hole_color_opacity.DataBindings.Add(New Binding("Value", Settings.HoleDrawingSettings.ColorHolesByExplosiveSettings, "EnabledColorMixingRatio", True, DataSourceUpdateMode.OnPropertyChanged))
 
         dui_hole_scale.DataBindings.Clear()
@@ -114,85 +114,85 @@ Partial Public Class TimingSceneSettingsSection
         If Settings IsNot Nothing Then chk_show_ring_labels.DataBindings.Add(New Binding("Checked", Settings.RingLabelSettings, "DrawLabels", True, DataSourceUpdateMode.OnPropertyChanged))
 
         chk_grid_show.DataBindings.Clear()
-        If Settings IsNot Nothing Then chk_grid_show.DataBindings.Add(New Binding("Checked", Settings, "DrawGrid", True, DataSourceUpdateMode.OnPropertyChanged))
+        If Settings IsNot Nothing Then chk_grid_show.DataBindings.Add(New Binding("Checked", Settings, NameOf(TimingViewSettings.ShowGridLayer), True, DataSourceUpdateMode.OnPropertyChanged))
         ' The grid, compass and scale toggles are enabled only while Settings.IsEditable is true.
         ' The info panels at the top of this method are bound the opposite way.
         If Settings IsNot Nothing Then chk_grid_show.DataBindings.Add(New Binding("Enabled", Settings, "IsEditable", True, DataSourceUpdateMode.OnPropertyChanged))
         chk_grid_visible.DataBindings.Clear()
-        ' This checkbox and chk_grid_show both bind to DrawGrid, so toggling either one updates
+        ' This checkbox and chk_grid_show both bind to ShowGridLayer, so toggling either one updates
         ' the other through the shared setting.
-        If Settings IsNot Nothing Then chk_grid_visible.DataBindings.Add(New Binding("Checked", Settings, "DrawGrid", True, DataSourceUpdateMode.OnPropertyChanged))
+        If Settings IsNot Nothing Then chk_grid_visible.DataBindings.Add(New Binding("Checked", Settings, NameOf(TimingViewSettings.ShowGridLayer), True, DataSourceUpdateMode.OnPropertyChanged))
         If Settings IsNot Nothing Then chk_grid_visible.DataBindings.Add(New Binding("Enabled", Settings, "IsEditable", True, DataSourceUpdateMode.OnPropertyChanged))
         chk_compass.DataBindings.Clear()
-        If Settings IsNot Nothing Then chk_compass.DataBindings.Add(New Binding("Checked", Settings, "DrawCompass", True, DataSourceUpdateMode.OnPropertyChanged))
+        If Settings IsNot Nothing Then chk_compass.DataBindings.Add(New Binding("Checked", Settings, NameOf(TimingViewSettings.ShowCompassLayer), True, DataSourceUpdateMode.OnPropertyChanged))
         If Settings IsNot Nothing Then chk_compass.DataBindings.Add(New Binding("Enabled", Settings, "IsEditable", True, DataSourceUpdateMode.OnPropertyChanged))
         chk_scale.DataBindings.Clear()
-        If Settings IsNot Nothing Then chk_scale.DataBindings.Add(New Binding("Checked", Settings, "DrawScale", True, DataSourceUpdateMode.OnPropertyChanged))
+        If Settings IsNot Nothing Then chk_scale.DataBindings.Add(New Binding("Checked", Settings, NameOf(TimingViewSettings.ShowScaleLayer), True, DataSourceUpdateMode.OnPropertyChanged))
         If Settings IsNot Nothing Then chk_scale.DataBindings.Add(New Binding("Enabled", Settings, "IsEditable", True, DataSourceUpdateMode.OnPropertyChanged))
 
         ls_surveyed_ring.DataBindings.Clear()
-        If Settings IsNot Nothing Then ls_surveyed_ring.DataBindings.Add(New Binding("NormalStyle", Settings.RingMarkerDisplaySettings, "SurveyedRing", True, DataSourceUpdateMode.OnPropertyChanged))
+        If Settings IsNot Nothing Then ls_surveyed_ring.DataBindings.Add(New Binding("SelectedLineStyle", Settings.RingMarkerDisplaySettings, NameOf(RingMarkersDisplaySettings.SurveyedRingStyle), True, DataSourceUpdateMode.OnPropertyChanged))
         ls_edited_ring.DataBindings.Clear()
-        If Settings IsNot Nothing Then ls_edited_ring.DataBindings.Add(New Binding("NormalStyle", Settings.RingMarkerDisplaySettings, "AppliedStyle", True, DataSourceUpdateMode.OnPropertyChanged))
+        If Settings IsNot Nothing Then ls_edited_ring.DataBindings.Add(New Binding("SelectedLineStyle", Settings.RingMarkerDisplaySettings, NameOf(RingMarkersDisplaySettings.EditedRingStyle), True, DataSourceUpdateMode.OnPropertyChanged))
         ls_planned.DataBindings.Clear()
-        If Settings IsNot Nothing Then ls_planned.DataBindings.Add(New Binding("NormalStyle", Settings.RingMarkerDisplaySettings, "PlannedRing", True, DataSourceUpdateMode.OnPropertyChanged))
+        If Settings IsNot Nothing Then ls_planned.DataBindings.Add(New Binding("SelectedLineStyle", Settings.RingMarkerDisplaySettings, NameOf(RingMarkersDisplaySettings.UneditedRingStyle), True, DataSourceUpdateMode.OnPropertyChanged))
 
         ls_explosive_holes.DataBindings.Clear()
-        ' Formatting is off on these Enabled bindings, so ActiveHolesDisplayMode and
-        ' MultiblastSettings are used directly as Boolean values. They enable the
+        ' Formatting is off on these Enabled bindings, so isColorByExplosiveSelected and
+        ' isColorByBlastSelected are used directly as Boolean values. They enable the
         ' explosive-colouring and multi-blast editors respectively.
-        If Settings IsNot Nothing Then ls_explosive_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, "ActiveHolesDisplayMode"))
-        If Settings IsNot Nothing Then ls_explosive_holes.DataBindings.Add(New Binding("NormalStyle", Settings.HoleDrawingSettings.ColorHolesByExplosiveSettings, "EnabledHoleStyle", True, DataSourceUpdateMode.OnPropertyChanged))
+        If Settings IsNot Nothing Then ls_explosive_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, NameOf(RingsetHolesDisplaySettings.isColorByExplosiveSelected)))
+        If Settings IsNot Nothing Then ls_explosive_holes.DataBindings.Add(New Binding("SelectedLineStyle", Settings.HoleDrawingSettings.ColorHolesByExplosiveSettings, NameOf(RingsetHolesColoredByExplosiveDrawingSettings.ExplosiveHoleOutline), True, DataSourceUpdateMode.OnPropertyChanged))
         ls_explosive_unavailable_holes.DataBindings.Clear()
-        If Settings IsNot Nothing Then ls_explosive_unavailable_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, "ActiveHolesDisplayMode"))
+        If Settings IsNot Nothing Then ls_explosive_unavailable_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, NameOf(RingsetHolesDisplaySettings.isColorByExplosiveSelected)))
         ' The data source is the style object reached through the path right now, not the path
         ' itself. If UnavailableHoleStyle is swapped for a new object, this binding keeps pointing
         ' at the old one until this method runs again.
-        If Settings IsNot Nothing Then ls_explosive_unavailable_holes.DataBindings.Add(New Binding("NormalStyle", Settings.HoleDrawingSettings.ColorHolesByExplosiveSettings.UnavailableHoleStyle, "Outline", True, DataSourceUpdateMode.OnPropertyChanged))
+        If Settings IsNot Nothing Then ls_explosive_unavailable_holes.DataBindings.Add(New Binding("SelectedLineStyle", Settings.HoleDrawingSettings.ColorHolesByExplosiveSettings.UnavailableHoleStyle, "Outline", True, DataSourceUpdateMode.OnPropertyChanged))
         ls_mb_unavailable_holes.DataBindings.Clear()
-        If Settings IsNot Nothing Then ls_mb_unavailable_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, "MultiblastSettings"))
-        If Settings IsNot Nothing Then ls_mb_unavailable_holes.DataBindings.Add(New Binding("NormalStyle", Settings.HoleDrawingSettings.MultiBlastHoleDrawingSettings.UnavailableHoleStyle, "Outline", True, DataSourceUpdateMode.OnPropertyChanged))
+        If Settings IsNot Nothing Then ls_mb_unavailable_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, NameOf(RingsetHolesDisplaySettings.isColorByBlastSelected)))
+        If Settings IsNot Nothing Then ls_mb_unavailable_holes.DataBindings.Add(New Binding("SelectedLineStyle", Settings.HoleDrawingSettings.MultiBlastHoleDrawingSettings.UnavailableHoleStyle, "Outline", True, DataSourceUpdateMode.OnPropertyChanged))
         ls_mb_unassigned_holes.DataBindings.Clear()
-        If Settings IsNot Nothing Then ls_mb_unassigned_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, "MultiblastSettings"))
-        If Settings IsNot Nothing Then ls_mb_unassigned_holes.DataBindings.Add(New Binding("NormalStyle", Settings.HoleDrawingSettings.MultiBlastHoleDrawingSettings.AvailableHoleStyle, "Outline", True, DataSourceUpdateMode.OnPropertyChanged))
+        If Settings IsNot Nothing Then ls_mb_unassigned_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, NameOf(RingsetHolesDisplaySettings.isColorByBlastSelected)))
+        If Settings IsNot Nothing Then ls_mb_unassigned_holes.DataBindings.Add(New Binding("SelectedLineStyle", Settings.HoleDrawingSettings.MultiBlastHoleDrawingSettings.AvailableHoleStyle, "Outline", True, DataSourceUpdateMode.OnPropertyChanged))
         ls_mb_in_blast_holes.DataBindings.Clear()
-        If Settings IsNot Nothing Then ls_mb_in_blast_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, "MultiblastSettings"))
-        If Settings IsNot Nothing Then ls_mb_in_blast_holes.DataBindings.Add(New Binding("NormalStyle", Settings.HoleDrawingSettings.MultiBlastHoleDrawingSettings, "MultiBlastInBSW", True, DataSourceUpdateMode.OnPropertyChanged))
+        If Settings IsNot Nothing Then ls_mb_in_blast_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, NameOf(RingsetHolesDisplaySettings.isColorByBlastSelected)))
+        If Settings IsNot Nothing Then ls_mb_in_blast_holes.DataBindings.Add(New Binding("SelectedLineStyle", Settings.HoleDrawingSettings.MultiBlastHoleDrawingSettings, "MultiBlastInBSW", True, DataSourceUpdateMode.OnPropertyChanged))
 
         cp_by_explosive_unavailable_holes.DataBindings.Clear()
-        If Settings IsNot Nothing Then cp_by_explosive_unavailable_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, "ActiveHolesDisplayMode"))
+        If Settings IsNot Nothing Then cp_by_explosive_unavailable_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, NameOf(RingsetHolesDisplaySettings.isColorByExplosiveSelected)))
         ' The colour picker binds to the Fill object inside the style. The outline editor above
         ' binds to the style's Outline, so one stored style feeds two editors.
         If Settings IsNot Nothing Then cp_by_explosive_unavailable_holes.DataBindings.Add(New Binding("SelectedColor", Settings.HoleDrawingSettings.ColorHolesByExplosiveSettings.UnavailableHoleStyle.Fill, "Color", True, DataSourceUpdateMode.OnPropertyChanged))
         cp_mb_unavailable_holes.DataBindings.Clear()
-        If Settings IsNot Nothing Then cp_mb_unavailable_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, "MultiblastSettings"))
+        If Settings IsNot Nothing Then cp_mb_unavailable_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, NameOf(RingsetHolesDisplaySettings.isColorByBlastSelected)))
         If Settings IsNot Nothing Then cp_mb_unavailable_holes.DataBindings.Add(New Binding("SelectedColor", Settings.HoleDrawingSettings.MultiBlastHoleDrawingSettings.UnavailableHoleStyle.Fill, "Color", True, DataSourceUpdateMode.OnPropertyChanged))
         cp_mb_unassigned_holes.DataBindings.Clear()
-        If Settings IsNot Nothing Then cp_mb_unassigned_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, "MultiblastSettings"))
+        If Settings IsNot Nothing Then cp_mb_unassigned_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, NameOf(RingsetHolesDisplaySettings.isColorByBlastSelected)))
         If Settings IsNot Nothing Then cp_mb_unassigned_holes.DataBindings.Add(New Binding("SelectedColor", Settings.HoleDrawingSettings.MultiBlastHoleDrawingSettings.AvailableHoleStyle.Fill, "Color", True, DataSourceUpdateMode.OnPropertyChanged))
 
         lbl_explosive_bg_opacity.DataBindings.Clear()
-        If Settings IsNot Nothing Then lbl_explosive_bg_opacity.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, "ActiveHolesDisplayMode"))
+        If Settings IsNot Nothing Then lbl_explosive_bg_opacity.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, NameOf(RingsetHolesDisplaySettings.isColorByExplosiveSelected)))
         lbl_explosive_explosive_hole_outline.DataBindings.Clear()
-        If Settings IsNot Nothing Then lbl_explosive_explosive_hole_outline.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, "ActiveHolesDisplayMode"))
+        If Settings IsNot Nothing Then lbl_explosive_explosive_hole_outline.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, NameOf(RingsetHolesDisplaySettings.isColorByExplosiveSelected)))
         lbl_explosive_header.DataBindings.Clear()
-        If Settings IsNot Nothing Then lbl_explosive_header.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, "ActiveHolesDisplayMode"))
+        If Settings IsNot Nothing Then lbl_explosive_header.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, NameOf(RingsetHolesDisplaySettings.isColorByExplosiveSelected)))
         lbl_explosive_multiple_mode.DataBindings.Clear()
-        If Settings IsNot Nothing Then lbl_explosive_multiple_mode.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, "ActiveHolesDisplayMode"))
+        If Settings IsNot Nothing Then lbl_explosive_multiple_mode.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, NameOf(RingsetHolesDisplaySettings.isColorByExplosiveSelected)))
         lbl_explosive_unavailable_hole.DataBindings.Clear()
-        If Settings IsNot Nothing Then lbl_explosive_unavailable_hole.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, "ActiveHolesDisplayMode"))
+        If Settings IsNot Nothing Then lbl_explosive_unavailable_hole.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, NameOf(RingsetHolesDisplaySettings.isColorByExplosiveSelected)))
 
         lbl_mb_coloring_header.DataBindings.Clear()
-        If Settings IsNot Nothing Then lbl_mb_coloring_header.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, "MultiblastSettings"))
+        If Settings IsNot Nothing Then lbl_mb_coloring_header.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, NameOf(RingsetHolesDisplaySettings.isColorByBlastSelected)))
         lbl_mb_unavailable_holes.DataBindings.Clear()
-        If Settings IsNot Nothing Then lbl_mb_unavailable_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, "MultiblastSettings"))
+        If Settings IsNot Nothing Then lbl_mb_unavailable_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, NameOf(RingsetHolesDisplaySettings.isColorByBlastSelected)))
         lbl_mb_unassigned_holes.DataBindings.Clear()
-        If Settings IsNot Nothing Then lbl_mb_unassigned_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, "MultiblastSettings"))
+        If Settings IsNot Nothing Then lbl_mb_unassigned_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, NameOf(RingsetHolesDisplaySettings.isColorByBlastSelected)))
         lbl_mb_in_blast_holes.DataBindings.Clear()
-        If Settings IsNot Nothing Then lbl_mb_in_blast_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, "MultiblastSettings"))
+        If Settings IsNot Nothing Then lbl_mb_in_blast_holes.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, NameOf(RingsetHolesDisplaySettings.isColorByBlastSelected)))
 
         cbo_hole_explosive_drawing.DataBindings.Clear()
-        If Settings IsNot Nothing Then cbo_hole_explosive_drawing.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, "ActiveHolesDisplayMode"))
+        If Settings IsNot Nothing Then cbo_hole_explosive_drawing.DataBindings.Add(New Binding("Enabled", Settings.HoleDrawingSettings, NameOf(RingsetHolesDisplaySettings.isColorByExplosiveSelected)))
 
         ts_ids.DataBindings.Clear()
         If Settings IsNot Nothing Then ts_ids.DataBindings.Add(New Binding("SelectedStyle", Settings.HolesLabelsStyle, "HoleIdStyle", True, DataSourceUpdateMode.OnPropertyChanged))

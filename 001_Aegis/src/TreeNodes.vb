@@ -158,6 +158,12 @@ Public Class PointAssetNode
     Implements ISupportsActions
 
 #Region "Constructors"
+    Public Sub New(point As PointAsset, project As Project)
+        MyBase.New()
+        _point = point
+        _project = project
+        If _point IsNot Nothing Then AddHandler _point.PropertyChanged, AddressOf _point_PropertyChanged
+    End Sub
 
 #End Region
 
@@ -297,6 +303,14 @@ Public Class ScalarFieldEntityNode
     Shared Sub New()
         SPECIFIC_ISOVALUE_COMMAND = My.Resources.UI_Strings.str_SpecificIsovalue
         BEST_FIT_COMMAND = My.Resources.UI_Strings.str_BestFitToWireframe
+    End Sub
+
+    ''' <summary>The tree node of a blast's scalar field.</summary>
+    Public Sub New(field As ScalarFieldEntity, blast As Blast)
+        MyBase.New()
+        _field = field
+        _blast = blast
+        If _field IsNot Nothing Then AddHandler _field.PropertyChanged, AddressOf _field_PropertyChanged
     End Sub
 
     Private Sub _field_PropertyChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)

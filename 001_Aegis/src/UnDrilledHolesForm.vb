@@ -22,6 +22,27 @@ Public Class UnDrilledHolesForm
     Private bindingList As StromaBindingList(Of UnDrilledHolesHelper.BindingEntry)
 
     ''' <summary>
+    ''' The undrilled holes of a ring set: edited on a copy holding them (NewRingSet), written back
+    ''' to the ring set on OK.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, ringSet As RingSet)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        OriginalRingSet = ringSet
+        NewRingSet = UnDrilledHolesHelper.CreateUndrilledRingset(ringSet)
+        GetMeshes()
+        AssignMeshes()
+        FillTreeControl()
+        FillGrid()
+        AddHandler btnOK.Click, AddressOf btnOK_Click
+        AddHandler btnCancel.Click, AddressOf btnCancel_Click
+        AddHandler HoleLayoutControl1.PropertyChanged, AddressOf ViewControlPropertyChanged
+        AddHandler StromaGrid1.GridControl.SelectionChanged, AddressOf GridSelectionChanged
+        AddHandler StromaGrid1.CellValueChanged, AddressOf StromaGrid1_CellValueChanged
+        AddHandler HelpButtonClicked, AddressOf UnDrilledHolesGhostHoles_Closing
+    End Sub
+
+    ''' <summary>
     ''' Must run before AssignMeshes and FillTreeControl, since both iterate these lists.
     ''' </summary>
     Private Sub GetMeshes()

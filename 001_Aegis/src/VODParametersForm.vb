@@ -130,6 +130,27 @@ Public Class VODParametersForm
 
 #End Region
 
+#Region "Constructor"
+    ''' <summary>
+    ''' Edits the VOD curve and the charge diameters of an explosive (the caller passes a copy and
+    ''' takes Controller.VODParameters / Controller.ChargeDiameters back on OK).
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, explosive As Explosive)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        warning_vod_image = My.Resources.Resources.warning_16x16
+        warning_charge_diameters_image = My.Resources.Resources.error_red_16x16
+        Dim bestFit As New VODBestFitManager()
+        Controller = New VODCurveDefinitionController(bestFit, explosive, New System.ComponentModel.BindingList(Of ExplosiveChargeDiameter)(If(explosive.ChargeDiameters, New List(Of ExplosiveChargeDiameter)).ToList()))
+        bestFit.UpdateBestFit(explosive)
+        InitializeFormValues()
+        InitializeChargeDiametersGrid()
+        InitializeParametersGrid()
+        UpdateVODParametersForm()
+        UpdateVODForm()
+    End Sub
+#End Region
+
 #Region "Updating Form Values"
     ''' <summary>
     ''' This procedure updates the form with new values for plots, datasets, etc.

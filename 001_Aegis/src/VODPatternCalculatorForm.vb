@@ -134,31 +134,31 @@ Partial Public Class VODPatternCalculatorForm
         dui_density.DataBindings.Clear()
         ' Reading Controller here creates the controller and hooks CalculationsUpdated if that has
         ' not happened yet.
-        dui_density.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_LOADED_DENSITY, True, DataSourceUpdateMode.OnValidation))
+        dui_density.DataBindings.Add(New Binding("BaseValue", Controller, VODPatternCalculatorController.PI_LOADED_DENSITY, True, DataSourceUpdateMode.OnValidation))
         dui_rws.DataBindings.Clear()
-        dui_rws.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_WEIGHT_STRENGTH, True, DataSourceUpdateMode.OnValidation))
+        dui_rws.DataBindings.Add(New Binding("BaseValue", Controller, VODPatternCalculatorController.PI_WEIGHT_STRENGTH, True, DataSourceUpdateMode.OnValidation))
         dui_rbs.DataBindings.Clear()
-        dui_rbs.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_BULK_STRENGTH, True, DataSourceUpdateMode.OnValidation))
+        dui_rbs.DataBindings.Add(New Binding("BaseValue", Controller, VODPatternCalculatorController.PI_BULK_STRENGTH, True, DataSourceUpdateMode.OnValidation))
         dui_thermochemical_energy.DataBindings.Clear()
-        dui_thermochemical_energy.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_THERMOCHEMICAL_ENERGY, True, DataSourceUpdateMode.OnValidation))
+        dui_thermochemical_energy.DataBindings.Add(New Binding("BaseValue", Controller, VODPatternCalculatorController.PI_THERMOCHEMICAL_ENERGY, True, DataSourceUpdateMode.OnValidation))
         dui_design_charge_diameter.DataBindings.Clear()
-        dui_design_charge_diameter.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_DESIGN_CHARGE_DIAMETER, True, DataSourceUpdateMode.OnValidation))
+        dui_design_charge_diameter.DataBindings.Add(New Binding("BaseValue", Controller, VODPatternCalculatorController.PI_DESIGN_CHARGE_DIAMETER, True, DataSourceUpdateMode.OnValidation))
         dui_design_vod.DataBindings.Clear()
-        dui_design_vod.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_SAMPLE_VELOCITY, True, DataSourceUpdateMode.OnValidation))
+        dui_design_vod.DataBindings.Add(New Binding("BaseValue", Controller, VODPatternCalculatorController.PI_SAMPLE_VELOCITY, True, DataSourceUpdateMode.OnValidation))
         dui_design_dp.DataBindings.Clear()
-        dui_design_dp.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_DETONATION_PRESSURE_DESIGN, True, DataSourceUpdateMode.OnValidation))
+        dui_design_dp.DataBindings.Add(New Binding("BaseValue", Controller, VODPatternCalculatorController.PI_DETONATION_PRESSURE_DESIGN, True, DataSourceUpdateMode.OnValidation))
         dui_design_bie.DataBindings.Clear()
-        dui_design_bie.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_BULK_INTERNAL_ENERGY_DESIGN, True, DataSourceUpdateMode.OnValidation))
+        dui_design_bie.DataBindings.Add(New Binding("BaseValue", Controller, VODPatternCalculatorController.PI_BULK_INTERNAL_ENERGY_DESIGN, True, DataSourceUpdateMode.OnValidation))
         dui_design_re.DataBindings.Clear()
 
         dui_max_manufactured_dp.DataBindings.Clear()
-        dui_max_manufactured_dp.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_DETONATION_PRESSURE_MAX_VELOCITY, True, DataSourceUpdateMode.OnValidation))
+        dui_max_manufactured_dp.DataBindings.Add(New Binding("BaseValue", Controller, VODPatternCalculatorController.PI_DETONATION_PRESSURE_MAX_VELOCITY, True, DataSourceUpdateMode.OnValidation))
         dui_max_manufactured_bie.DataBindings.Clear()
-        dui_max_manufactured_bie.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_BULK_INTERNAL_ENERGY_MAX_VELOCITY, True, DataSourceUpdateMode.OnValidation))
+        dui_max_manufactured_bie.DataBindings.Add(New Binding("BaseValue", Controller, VODPatternCalculatorController.PI_BULK_INTERNAL_ENERGY_MAX_VELOCITY, True, DataSourceUpdateMode.OnValidation))
         dui_min_manufactured_diameter.DataBindings.Clear()
-        dui_min_manufactured_diameter.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_CRITICAL_DIAMETER, True, DataSourceUpdateMode.OnValidation))
+        dui_min_manufactured_diameter.DataBindings.Add(New Binding("BaseValue", Controller, VODPatternCalculatorController.PI_CRITICAL_DIAMETER, True, DataSourceUpdateMode.OnValidation))
         dui_min_manufactured_vod.DataBindings.Clear()
-        dui_min_manufactured_vod.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_MINIMUM_DIAMETER_VOD, True, DataSourceUpdateMode.OnValidation))
+        dui_min_manufactured_vod.DataBindings.Add(New Binding("BaseValue", Controller, VODPatternCalculatorController.PI_MINIMUM_DIAMETER_VOD, True, DataSourceUpdateMode.OnValidation))
         ' dui_design_re was cleared further up. Its binding is added here, and only the order
         ' differs from the others.
         dui_design_re.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_REACTION_EXTENT, True, DataSourceUpdateMode.OnValidation))
@@ -202,6 +202,18 @@ Partial Public Class VODPatternCalculatorForm
         ApplyLocalizedResources()
 
         CreateBindings()
+    End Sub
+
+    ''' <summary>
+    ''' The calculator for one explosive; chargeDiameter (NaN = none) is the design diameter the
+    ''' chart marks. The units follow the active project.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, explosive As UUBase.Common.Core.Explosive, chargeDiameter As Double)
+        Me.New()
+        _global = globalSettings
+        If _global IsNot Nothing AndAlso _global.ActiveProject IsNot Nothing Then IsProjectMetric = _global.ActiveProject.Metric
+        Controller.Explosive = explosive
+        If Not Double.IsNaN(chargeDiameter) Then Controller.DesignChargeDiameter = chargeDiameter
     End Sub
 #End Region
 

@@ -82,10 +82,10 @@ Public Class WorkbookStartScreen
     End Sub
 
     Private Sub btn_reflection_Click(sender As Object, e As EventArgs) Handles btn_reflection.Click
-        Dim reflectionCalculatorView As ReflectionCalculatorView
+        Dim reflectionViewControl As ReflectionViewControl
 
-        reflectionCalculatorView = New ReflectionCalculatorView(_global)
-        RaiseEvent ControlOpened(reflectionCalculatorView)
+        reflectionViewControl = New ReflectionViewControl(_global)
+        RaiseEvent ControlOpened(reflectionViewControl)
 
     End Sub
 

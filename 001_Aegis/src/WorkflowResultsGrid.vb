@@ -99,7 +99,7 @@ Public Class WorkflowResultsGrid
                 .AutoSizeMode = ColumnAutoSizeMode.AllCellsExceptHeader,
                 .Width = 261,
                 .DataPropertyName = NameOf(ResultsRow.GaugeValue),
-                .EditorType = GetType(GaugeMeterEditControl)
+                .EditorType = GetType(GridGaugeEditControl)
             }
 
 
@@ -309,5 +309,36 @@ Public Class WorkflowResultsGrid
     End Sub
 
 #End Region
+
+    ''' <summary>The result cell: the pass, warning or fail mark of the row's Pass value.</summary>
+    Private Class ImageButtonControl
+        Inherits GridImageEditControl
+
+        Private _result As Object
+
+        Public Overrides Property EditorValue As Object
+            Get
+                Return _result
+            End Get
+            Set(value As Object)
+                _result = value
+                If TypeOf value Is PassFailWarnEnum Then
+                    Select Case CType(value, PassFailWarnEnum)
+                        Case PassFailWarnEnum.Pass : Image = My.Resources.Resources.check_16x16
+                        Case PassFailWarnEnum.Warn : Image = My.Resources.Resources.warning_16x16
+                        Case Else : Image = My.Resources.Resources.error_red_16x16
+                    End Select
+                Else
+                    Image = Nothing
+                End If
+            End Set
+        End Property
+
+        Public Overrides ReadOnly Property EditorValueType As Type
+            Get
+                Return GetType(PassFailWarnEnum)
+            End Get
+        End Property
+    End Class
 
 End Class

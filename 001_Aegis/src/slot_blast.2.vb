@@ -10,7 +10,7 @@ Imports calmeZo.Aegis.Base
 Partial Public Class slot_blast
     Inherits System.Windows.Forms.Form
 
-    Private Sub LoadBlastButton_Click(sender As Object, e As EventArgs)
+    Private Sub LoadBlastButton_Click(sender As Object, e As EventArgs) Handles BlastFromChargesButton.Click
         'blasting
         Dim swellFactor As Double?
         Dim intactVolumeAdjustmentFactor As Double?
@@ -49,7 +49,7 @@ Partial Public Class slot_blast
 
         ' Holes and slots come from the tree's current selection. An empty selection is passed on
         ' unchanged.
-        Dim newBlast = CreateBlast(holes, slots, swellFactor.Value, isoDistance.Value, resolution.Value, intactVolumeAdjustmentFactor.Value, blastColor)
+        Dim newBlast = CreateBlastFromCharges(holes, slots, swellFactor.Value, isoDistance.Value, resolution.Value, intactVolumeAdjustmentFactor.Value, blastColor)
         BlastListBox.Items.Add(newBlast)
 
         ' Abs keeps the logged volume positive even if the mesh reports a negative volume.
@@ -191,12 +191,12 @@ Partial Public Class slot_blast
         LogWrite("")
 
         ' All parsed values have been checked for a value above, so each .Value is safe to read.
-        RunAlgorithm(selectedExplosive, selectedPrimer, selectedDetonator, holes, slots, plugDistance.Value, chargeCollar.Value, minChargeLength.Value, stemming.Value,
+        FindChargeCollarDepth(selectedExplosive, selectedPrimer, selectedDetonator, holes, slots, plugDistance.Value, chargeCollar.Value, minChargeLength.Value, stemming.Value,
                      remainingRockVolume, swellFactor.Value, volumeTolerance.Value, intactVolumeAdjustmentFactor.Value, isoDistance.Value, resolution.Value, blastColor)
 
         ' The same call ends RemoveChargesButton_Click, run here on the selection used for the
         ' algorithm.
-        PostGroupingHoleSelection(holes, slots, False)
+        ClearCharges(holes, slots, False)
     End Sub
 
     Private Sub RemoveChargesButton_Click(sender As Object, e As EventArgs) Handles RemoveChargesButton.Click
@@ -204,7 +204,7 @@ Partial Public Class slot_blast
         Dim selectedslots As List(Of Slot)
         selectedHoles = ScenariosTree.GetSelectedHoles
         selectedslots = ScenariosTree.GetSelectedSlots
-        PostGroupingHoleSelection(selectedHoles, selectedslots, False)
+        ClearCharges(selectedHoles, selectedslots, False)
     End Sub
 
     Private Sub ExplosiveCombobox_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ExplosiveCombobox.SelectedIndexChanged

@@ -318,7 +318,7 @@ Partial Public Class slot_blast
 
         If slot_segments IsNot Nothing AndAlso slot_segments.Count > 0 Then all_segments.AddRange(slot_segments)
 
-        Dim m As AegisMesh = ott(all_segments, first_relieve, last_relieve, fill_color)
+        Dim m As AegisMesh = getWireframeMesh(all_segments, last_relieve, first_relieve, fill_color)
         blast.BreakMesh = m
         blast.BreakMesh.Color = fill_color
 
@@ -356,7 +356,7 @@ Partial Public Class slot_blast
 
         If slot_segments IsNot Nothing AndAlso slot_segments.Count > 0 Then all_segments.AddRange(slot_segments)
 
-        Dim m As AegisMesh = ott(all_segments, first_relieve, last_relieve, fill_color)
+        Dim m As AegisMesh = getWireframeMesh(all_segments, last_relieve, first_relieve, fill_color)
         blast.BreakMesh = m
         blast.BreakMesh.Color = fill_color
 
@@ -407,7 +407,7 @@ Partial Public Class slot_blast
             Dim result_volume As Double = 0
 
             If all_segments.Count > 0 Then
-                Dim m As AegisMesh = ott(all_segments, first_relieve, last_relieve, fill_color)
+                Dim m As AegisMesh = getWireframeMesh(all_segments, last_relieve, first_relieve, fill_color)
                 result_volume = Math.Abs(m.Volume)
                 result_tonnes = result_volume * rock_density
             Else

@@ -146,15 +146,15 @@ Partial Public Class slot_blast
 
         ' Each value is asked for only if the one before it is not Nothing. The first Nothing ends
         ' the chain and no volume is computed.
-        r = GetExcavationRadius()
+        r = GetSwellFactorFromTextbox()
         If r IsNot Nothing Then
-            c = GetVOD()
+            c = GetIntactVolumeAdjustmentFactorFromTextbox()
             If c IsNot Nothing Then
-                d = GetColumnDelta()
+                d = GetForwardFlyerResolutionFromTextbox()
                 If d IsNot Nothing Then
-                    n = GetNoOfDecks()
+                    n = GetForwardFlyerIsoDistanceFromTextbox()
                     If n IsNot Nothing Then
-                        cr = GetMeshColor()
+                        cr = GetBlastColor()
                         v = getVolumeFromSelection(ScenariosTree.GetSelectedHoles(), ScenariosTree.GetSelectedSlots(), r, d, n, c, cr)
                         LogWrite(String.Format(My.Resources.UI_Strings.msg_Charge_Volume_in_cubiesm, v))
                     End If
@@ -185,12 +185,12 @@ Partial Public Class slot_blast
         Dim c As Nullable(Of Double)
         Dim d As Nullable(Of Double)
 
-        r = GetStartingVolume()
+        r = GetSearchVolumeFromTextbox()
         ' If no starting volume is given, the sum starts at 0.
         If r Is Nothing Then r = New Double
-        c = GetExcavationRadius()
+        c = GetSwellFactorFromTextbox()
         If c IsNot Nothing Then
-            d = GetVOD()
+            d = GetIntactVolumeAdjustmentFactorFromTextbox()
             If d IsNot Nothing Then TotalChargeVolume(r, c, d)
         End If
     End Sub
@@ -274,12 +274,12 @@ Partial Public Class slot_blast
 
 #Region "Set ED and Detonator"
 
-    Private Sub SetExplosiveDetonator_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub SetExplosiveDetonator_Click(sender As System.Object, e As System.EventArgs) Handles ChangeProductsButton.Click
         Dim exp As Explosive
         Dim pri As Primer
         Dim det As Detonator
 
-        If ValidateExplosiveInput() Then
+        If IsBlastDrillingInfoSelected() Then
             exp = GetExplosive()
             pri = GetPrimer()
             det = GetDetonator()

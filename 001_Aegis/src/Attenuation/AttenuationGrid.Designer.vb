@@ -3,6 +3,26 @@ Namespace Attenuation
     Partial Class AttenuationGrid
         Inherits UnitSelectorColumnGrid
 
+        <System.Diagnostics.DebuggerNonUserCode()>
+        Public Sub New(ByVal container As System.ComponentModel.IContainer)
+            MyClass.New()
+
+            'Required for Windows.Forms Class Composition Designer support
+            If (container IsNot Nothing) Then
+                container.Add(Me)
+            End If
+
+        End Sub
+
+        <System.Diagnostics.DebuggerNonUserCode()>
+        Public Sub New()
+            MyBase.New()
+
+            'This call is required by the Component Designer.
+            InitializeComponent()
+
+        End Sub
+
         'Control overrides dispose to clean up the component list.
         <System.Diagnostics.DebuggerNonUserCode()> _
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)

@@ -66,6 +66,14 @@ Public Module PointCriteriaFilter
         Public Property Tags As String
         Public Property Name As String
         Public Property GroupName As String
+
+        ''' <summary>What a criteria string may test of the point: its tags (comma-separated), name and group.</summary>
+        Public Sub New(asset As PointAsset)
+            Point = asset
+            Tags = If(asset.DescriptiveTags Is Nothing, String.Empty, String.Join(",", asset.DescriptiveTags))
+            Name = asset.Name
+            GroupName = asset.GroupName
+        End Sub
     End Class
 
     ''' <summary>

@@ -110,6 +110,13 @@ Partial Public Class PointConditionalStyleGrid
         AddHandler GridView1.ShownEditor, AddressOf HandleGridShownEditor
     End Sub
 
+    ''' <summary>A left click on a row's check box toggles it at once (one click, as the wireframe grid's).</summary>
+    Private Sub HandleMouseDownEvent(sender As Object, e As MouseEventArgs)
+        Dim edit = TryCast(sender, DevExpress.XtraEditors.CheckEdit)
+        If edit Is Nothing OrElse e.Button <> MouseButtons.Left Then Return
+        edit.Checked = Not edit.Checked
+    End Sub
+
     Private Sub SetFocusedRowAndConfigureButtons(index As Integer)
         ' Refresh comes before focusing so the handle points into the reordered list. Changing the
         ' focus raises FocusedRowChanged, which reconfigures the buttons.

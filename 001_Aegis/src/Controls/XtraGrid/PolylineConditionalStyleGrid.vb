@@ -136,6 +136,13 @@ Public Class PolylineConditionalStyleGrid
     Private Controller As PolylineConditionalStyleGridController
 #End Region
 #Region "Event Handlers"
+    ''' <summary>A left click on a row's check box toggles it at once (one click, as the wireframe grid's).</summary>
+    Private Sub CheckEditBoxed_MouseDown(sender As Object, e As MouseEventArgs)
+        Dim edit = TryCast(sender, DevExpress.XtraEditors.CheckEdit)
+        If edit Is Nothing OrElse e.Button <> MouseButtons.Left Then Return
+        edit.Checked = Not edit.Checked
+    End Sub
+
     Private Sub Controller_DataChanged(sender As Object, e As EventArgs)
         RaiseEvent DataChanged(Me, EventArgs.Empty)
     End Sub

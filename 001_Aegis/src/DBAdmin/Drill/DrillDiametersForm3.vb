@@ -32,6 +32,20 @@ Public Class DrillDiametersForm3
 
     Public Const PI_DISPLAYBASEUNITS As String = "DisplayBaseUnits"
 
+    ''' <summary>The bit diameters of the active ring set's drill rig (the ring set named ringSetID); OK writes them back.</summary>
+    Public Sub New(globalSettings As GlobalSettings, ringSetID As String)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        Me.Text = $"{Me.Text} - {ringSetID}"
+        selectedRig = globalSettings.ActiveProject.ActiveScenario.ActiveRingSet.Drill
+        AllAvailBits = New List(Of DrillRigHoleDiameter)(selectedRig.AvailableHoleDiameters)
+        AvailBitDataGridMaster = New List(Of DrillRigHoleDiameter)(selectedRig.AvailableHoleDiameters)
+        DrillDiametersGridSetup()
+        PopulateAvailableBitsToGridControl()
+        DeterminIfToolButtonsShouldBeEnabled()
+        AddHandler HelpButtonClicked, AddressOf HandleHelpRequested
+    End Sub
+
     Private Sub DrillDiametersGridSetup()
         Dim rightAlign As StringAlignment = StringAlignment.Center
         Dim leftAlign As StringAlignment = StringAlignment.Far

@@ -11,6 +11,22 @@ Partial Public Class HoleRotationRoundingForm
     Private _acceptPressed As Boolean
     Private _controller As HoleRotationRoundingFormController
 
+    ''' <summary>Integer hole rotations for the rings of the active ring set, with the settings last kept with OK.</summary>
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _controller = New HoleRotationRoundingFormController(globalSettings.ActiveProject.ActiveScenario)
+        PersistFromApp()
+        SetupDUIs()
+        SetupDataBindings()
+        SelectableRingObjectsTree1.UpdateTree(_controller.RingSet, False)
+        AddHandler _controller.PropertyChanged, AddressOf HandleControllerOnPropertyChanged
+        AddHandler _controller.RingRotationError, AddressOf _controller_OnError
+        AddHandler _controller.SelectedRingSetUpdated, AddressOf _rootController_RingSetChanged
+        AddHandler FormClosing, AddressOf HoleRotationRoundingForm_FormClosing
+        AddHandler MyBase.HelpButtonClicked, AddressOf Dialog_HelpRequested
+    End Sub
+
 #Region "Private Functions"
 
 

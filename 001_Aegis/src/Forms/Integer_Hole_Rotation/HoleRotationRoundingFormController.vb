@@ -22,6 +22,18 @@ Public Class HoleRotationRoundingFormController
     Private _initialRingSet As RingSet
     Private _activeScenario As Scenario
 
+    ''' <summary>
+    ''' The rounding of the scenario's active ring set; a copy of the ring set as it is now is kept
+    ''' for RestoreRingset.
+    ''' </summary>
+    Public Sub New(scenario As Scenario)
+        _loading = True
+        _activeScenario = scenario
+        _selectedRingSet = scenario.ActiveRingSet
+        _initialRingSet = _selectedRingSet.Clone
+        _loading = False
+    End Sub
+
 #Region "Page Independent Parameters"
     Public Const PI_NUM_DECIMAL_DIGITS = "NumDecimalDigits"
     Private _numDecimalDigits As Integer

@@ -9,6 +9,16 @@ Partial Public Class PointProperties
 
     Private yes_to_all As Boolean
 
+    ''' <summary>The properties of one point of the project tree; edits go to a copy, applied at OK.</summary>
+    Public Sub New(globalSettings As GlobalSettings, point As calmeZo.Aegis.UI.Assets.PointAsset)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        point_properties_view_model = New PointPropertiesViewModel(point)
+        txtb_name.DataBindings.Add("Text", point_properties_view_model, NameOf(PointPropertiesViewModel.PointName), False, DataSourceUpdateMode.OnPropertyChanged)
+        SwitchButtonVisible.DataBindings.Add("Value", point_properties_view_model, NameOf(PointPropertiesViewModel.Visible), False, DataSourceUpdateMode.OnPropertyChanged)
+        SetupRightClickCopyOnControls()
+    End Sub
+
     Public Sub tags_token_editor_ValidateToken(sender As Object, e As EventArgs) Handles tags_token_editor.Validated, tags_token_editor.RemovingToken
 
         ' Rebuilt from the editor's current tokens each time rather than patched, so the list

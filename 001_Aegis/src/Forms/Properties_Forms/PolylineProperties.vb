@@ -9,6 +9,19 @@ Partial Public Class PolylineProperties
     Private ReadOnly PropertyList As PolylinePropertiesViewModel
     Private blnOKClicked As Boolean = False
 
+    ''' <summary>The properties of one path; edits go to a copy, applied at OK (PolylineProperties_Closing).</summary>
+    Public Sub New(globalSettings As GlobalSettings, path As AegisPath)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        PropertyList = New PolylinePropertiesViewModel(path, False)
+        txtb_name.DataBindings.Add("Text", PropertyList, NameOf(PolylinePropertiesViewModel.PolylineName), False, DataSourceUpdateMode.OnPropertyChanged)
+        SwitchButtonVisible.DataBindings.Add("Value", PropertyList, NameOf(PolylinePropertiesViewModel.Visible), False, DataSourceUpdateMode.OnPropertyChanged)
+        lbl_source_file.Text = PropertyList.SourceFile
+        lbl_imported.Text = PropertyList.ImportDate
+        AddFieldsToPropertyManager()
+        AddHandler FormClosed, AddressOf PolylineProperties_Closing
+    End Sub
+
     ''' <summary>
     ''' Rebuilds the tag list from the editor's current tokens each time, rather than adding, so
     ''' repeated events never pile up duplicates.

@@ -16,6 +16,11 @@ Public Class PolylinePropertiesViewModel
         _unedited = p_asset
         _edited = p_asset.Clone()
         _pointIsInReport = pointIsInReport
+        _polylineName = p_asset.Id
+        _polylineVisibility = p_asset.Visible
+        _designColor = p_asset.color
+        _sourceFileString = p_asset.SourceFile
+        _importDateString = p_asset.ImportDate.ToString()
     End Sub
 
     Private _polylineName As String

@@ -79,7 +79,7 @@ Partial Class ExportResultsControl
         Me.UploadCircleProgressBar.AnimationSpeed = 500
         Me.UploadCircleProgressBar.BackColor = System.Drawing.Color.Transparent
         Me.UploadCircleProgressBar.ForeColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
-        Me.UploadCircleProgressBar.ImageSize = calmeZo.UI.Controls.Modules.ImageSize.Px16
+        Me.UploadCircleProgressBar.ImageSize = calmeZo.UI.Controls.Modules.ImageSize.Px20
         Me.UploadCircleProgressBar.InnerColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
         Me.UploadCircleProgressBar.InnerMargin = 0
         Me.UploadCircleProgressBar.InnerWidth = 0

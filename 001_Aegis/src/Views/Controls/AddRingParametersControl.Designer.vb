@@ -47,7 +47,7 @@ Partial Class AddRingParametersControl
         Me.endDumpLabel = New DevComponents.DotNetBar.LabelX()
         Me.startDumpLabel = New DevComponents.DotNetBar.LabelX()
         Me.copyRingPlaneTreePanel = New DevComponents.DotNetBar.PanelEx()
-        Me.copyRingPlaneTree = New Aegis.Views.Controls.CopyRingPlaneTreeControl()
+        Me.copyRingPlaneTree = New Aegis.CopyRingPlaneTreeControl()
         Me.maximumRingsPanel = New DevComponents.DotNetBar.PanelEx()
         Me.LabelX5 = New DevComponents.DotNetBar.LabelX()
         Me.ringLimitDoubleUnitInput = New CalteNor.DoubleUnitInput3()
@@ -458,7 +458,7 @@ Partial Class AddRingParametersControl
         resources.ApplyResources(Me.burdenUnitNumericDisplayTextbox, "burdenUnitNumericDisplayTextbox")
         Me.burdenUnitNumericDisplayTextbox.BackColor = System.Drawing.Color.Transparent
         Me.burdenUnitNumericDisplayTextbox.DisplayDigits = 2
-        Me.burdenUnitNumericDisplayTextbox.DisplayUnit = Global.UU_CAD.LineUnit.Meter
+        Me.burdenUnitNumericDisplayTextbox.DisplayUnit = UUBase.Common.Math.Units.LengthConverter.IDX_m
         Me.burdenUnitNumericDisplayTextbox.MaxBaseValue = Double.PositiveInfinity
         Me.burdenUnitNumericDisplayTextbox.MinBaseValue = 0.1R
         Me.burdenUnitNumericDisplayTextbox.Name = "burdenUnitNumericDisplayTextbox"
@@ -550,7 +550,7 @@ Partial Class AddRingParametersControl
     Friend WithEvents LabelX7 As DevComponents.DotNetBar.LabelX
     Friend WithEvents LabelX4 As DevComponents.DotNetBar.LabelX
     Friend WithEvents copyRingPlaneTreePanel As DevComponents.DotNetBar.PanelEx
-    Friend WithEvents copyRingPlaneTree As Aegis.Views.Controls.CopyRingPlaneTreeControl
+    Friend WithEvents copyRingPlaneTree As Aegis.CopyRingPlaneTreeControl
     Friend WithEvents LabelX3 As DevComponents.DotNetBar.LabelX
     Friend WithEvents ringLimitCheckBox As DevComponents.DotNetBar.Controls.CheckBoxX
     Friend WithEvents LabelX8 As DevComponents.DotNetBar.LabelX

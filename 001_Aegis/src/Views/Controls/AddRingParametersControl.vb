@@ -98,7 +98,7 @@ Public Class AddRingParametersControl
 
 #Region "Methods"
     Private Sub registerDataBindings()
-        burdenUnitNumericDisplayTextbox.DataBindings.Add(New Binding(NameOf(burdenUnitNumericDisplayTextbox.DisplayValue), Me, NameOf(Burdens), True, DataSourceUpdateMode.OnPropertyChanged))
+        burdenUnitNumericDisplayTextbox.DataBindings.Add(New Binding(NameOf(burdenUnitNumericDisplayTextbox.BaseValues), Me, NameOf(Burdens), True, DataSourceUpdateMode.OnPropertyChanged))
         startOffsetDoubleUnitInput3Textbox.DataBindings.Add(New Binding(NameOf(startOffsetDoubleUnitInput3Textbox.DisplayValue), StopeLayoutParameters, NameOf(StopeLayoutParameters.StartOffset), True, DataSourceUpdateMode.OnPropertyChanged))
         ' The minimums are set after binding and replace the designer values; the ring limit
         ' minimum drops from the designer's 1 to 0.
