@@ -43,6 +43,15 @@ Public MustInherit Class HoleGridAbstractRow
 
     Public ReadOnly Property AssociatedSlot As UUBase.Common.Core.Slot
 
+    ''' <summary>
+    ''' A row for a hole (slot Nothing) or for a slot (hole Nothing) of the ring entity.
+    ''' </summary>
+    Protected Sub New(hole As UUBase.Common.Core.Hole, ringEntity As RingEntity, slot As UUBase.Common.Core.Slot)
+        AssociatedHole = hole
+        AssociatedRingEntity = ringEntity
+        AssociatedSlot = slot
+    End Sub
+
 #End Region
 
 #Region "Non-Editable properties"

@@ -75,6 +75,36 @@ Public Class HoleGridControl
     Private CellMenu As HoleGridContextMenu
 
     ''' <summary>
+    ''' The holes table of the main window: the rows of the active ring's holes and slot from the view
+    ''' model, its columns, the context menu and the tool bar's settings, digits, view and unit buttons.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, parent As Control)
+        InitializeComponent()
+        appGlobalSettings = globalSettings
+        MyParentForm = parent
+        HoleGridViewModel = New HoleGridViewModel(globalSettings, parent)
+
+        CellMenu = New HoleGridContextMenu(False)
+        AddHandler CellMenu.CopyPressed, AddressOf OnClickCopy
+        AddHandler CellMenu.UpdateLengthPressed, AddressOf DataGridContextMenu_PopupContainerUnloaded
+        AddHandler CellMenu.UpdateRodCountPressed, AddressOf UpdateLengthsThroughRodCount
+        AddHandler CellMenu.UpdateBreakthroughTruePressed, AddressOf breakThroughToolStripMenuItem_PopupContainerUnloaded
+        AddHandler CellMenu.UpdateBreakthroughFalsePressed, AddressOf breakThroughToEndPopupContainerUnloaded
+
+        InitializeColumns()
+        AddHandler SuperGridControl1.MouseClick, AddressOf MouseClickHandler
+        AddHandler SuperGridControl1.CellValueChanged, Sub(s, e) OnCellChangeCommited()
+
+        AddHandler HoleGridViewModel.SettingsChanged, AddressOf OnSettingsChanged
+        AddHandler HoleGridViewModel.RowsChanged, AddressOf OnRowsChanged
+        AddHandler HoleGridViewModel.SelectedRowsChanged, AddressOf OnSelectedRowsChanged
+        AddHandler HoleGridViewModel.SortingOrderUpdated, AddressOf SortColumnNumber
+
+        OnSettingsChanged()
+        OnRowsChanged()
+    End Sub
+
+    ''' <summary>
     ''' Each binding collection is cleared before adding. WinForms throws if a second binding
     ''' targets the same property, so this makes the method safe to call more than once.
     ''' </summary>
@@ -399,7 +429,9 @@ Public Class HoleGridControl
 
     Private Sub OnSettingsChanged()
         ' A change to settings is applied to columns only through this call.
+        If HoleGridViewModel.Settings Is Nothing Then Return
         UpdateVisibleColumns()
+        UpdateColumnConventions()
     End Sub
 
     Private Sub OnRowsChanged()

@@ -3,6 +3,14 @@ Partial Public Class HoleGridDisplaySettingsForm
 
     Private holes_settings As HoleGridDisplaySettings
 
+    Public Sub New(global_settings As GlobalSettings, settings As HoleGridDisplaySettings)
+        MyBase.New(global_settings)
+        InitializeComponent()
+        holes_settings = settings
+        _subSections.Add(New HoleGridSettingsSection(global_settings, settings))
+        AddControls()
+    End Sub
+
     Protected Overrides Function EnableRunTimeTabOrder() As Boolean
         Return False
     End Function

@@ -10,6 +10,15 @@ Public Class HoleGridSettingsSection
     Private Display_settings As HoleGridDisplaySettings
     Private presentation As HoleGridSettingsSection_pres
 
+    Public Sub New(global_settings As GlobalSettings, settings As HoleGridDisplaySettings)
+        MyBase.New(global_settings, settings)
+        InitializeComponent()
+        Display_settings = settings
+        presentation = New HoleGridSettingsSection_pres(settings)
+        Initialize()
+        AddHandler settings.PropertyChanged, AddressOf On_PropertyChanged
+    End Sub
+
     Public Overrides Function GetHelpId() As TopicIds.HelpTopicIds
         Return TopicIds.HelpTopicIds.IDH_TOPIC_HOLES_GRID___SETTINGS
     End Function
@@ -75,6 +84,10 @@ Public Class HoleGridSettingsSection
 
     Private Class HoleGridSettingsSection_pres
         Private m_Display_settings As HoleGridDisplaySettings
+
+        Public Sub New(settings As HoleGridDisplaySettings)
+            m_Display_settings = settings
+        End Sub
 
         Public Sub Set_units(index As Integer)
             ' With no settings attached, edits are dropped.

@@ -7,6 +7,10 @@ Imports calmeZo.Utilities.Strings
 Partial Public Class HoleGridHoleRow
     Inherits HoleGridAbstractRow
 
+    Public Sub New(hole As Hole, ringEntity As RingEntity)
+        MyBase.New(hole, ringEntity, Nothing)
+    End Sub
+
 #Region "Features"
 
     ''' <summary>
@@ -127,6 +131,10 @@ End Class
 
 Partial Public Class HoleGridSlotRow
     Inherits HoleGridAbstractRow
+
+    Public Sub New(slot As Slot, ringEntity As RingEntity)
+        MyBase.New(Nothing, ringEntity, slot)
+    End Sub
 
 #Region "Features"
 

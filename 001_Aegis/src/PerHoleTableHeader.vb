@@ -461,7 +461,7 @@ Public Class PerHoleTableHeader
         Dim polylineName = CType(args.Parameters(0).Evaluate, String)
 
         ' Find the polyline
-        Dim myPolyline = _model.Ring.RingSet.Scenario.Project.GetPolylineByName(polylineName)
+        Dim myPolyline = _model.Ring.RingSet.Scenario.Project.GetProjectPaths().FirstOrDefault(Function(p) p.Id = polylineName)
         If myPolyline Is Nothing Then
             args.Result = Double.NaN
             Return
@@ -493,7 +493,7 @@ Public Class PerHoleTableHeader
         End If
 
         Dim polylineName = CType(args.Parameters(0).Evaluate, String)
-        Dim myPolyline = _model.Ring.RingSet.Scenario.Project.GetPolylineByName(polylineName)
+        Dim myPolyline = _model.Ring.RingSet.Scenario.Project.GetProjectPaths().FirstOrDefault(Function(p) p.Id = polylineName)
         Dim pivotpoint As Point3 = New Point3(_model.HolePivotX(True), _model.HolePivotY(True), _model.HolePivotZ(True))
 
         If myPolyline Is Nothing OrElse pivotpoint Is Nothing OrElse

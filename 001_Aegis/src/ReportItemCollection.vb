@@ -157,7 +157,8 @@ Partial Public Class ReportItemCollection
         GetType(StopeDiameterTableItem),
         GetType(VODGraphItem_DEPRECATED),
         GetType(WeightPerDelayTable),
-        GetType(PrimerTableItem)
+        GetType(PrimerTableItem),
+        GetType(DispersantScheduleTableViewItem)
         }
 #End Region
 

@@ -55,6 +55,12 @@ Public Class WorkflowResultsGrid
 
 #End Region
 
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+        InitializeGrid()
+    End Sub
+
     Private Sub InitializeGrid()
 
         If True Then

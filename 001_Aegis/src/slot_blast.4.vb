@@ -146,13 +146,13 @@ Partial Public Class slot_blast
 
         ' Each value is asked for only if the one before it is not Nothing. The first Nothing ends
         ' the chain and no volume is computed.
-        r = GetSwellFactorFromTextbox()
+        r = GetExcavationRadius()
         If r IsNot Nothing Then
-            c = GetIntactVolumeAdjustmentFactorFromTextbox()
+            c = GetVOD()
             If c IsNot Nothing Then
-                d = GetForwardFlyerResolutionFromTextbox()
+                d = GetColumnDelta()
                 If d IsNot Nothing Then
-                    n = GetForwardFlyerIsoDistanceFromTextbox()
+                    n = GetNoOfDecks()
                     If n IsNot Nothing Then
                         cr = GetBlastColor()
                         v = getVolumeFromSelection(ScenariosTree.GetSelectedHoles(), ScenariosTree.GetSelectedSlots(), r, d, n, c, cr)
@@ -185,12 +185,12 @@ Partial Public Class slot_blast
         Dim c As Nullable(Of Double)
         Dim d As Nullable(Of Double)
 
-        r = GetSearchVolumeFromTextbox()
+        r = GetStartingVolume()
         ' If no starting volume is given, the sum starts at 0.
         If r Is Nothing Then r = New Double
-        c = GetSwellFactorFromTextbox()
+        c = GetExcavationRadius()
         If c IsNot Nothing Then
-            d = GetIntactVolumeAdjustmentFactorFromTextbox()
+            d = GetVOD()
             If d IsNot Nothing Then TotalChargeVolume(r, c, d)
         End If
     End Sub

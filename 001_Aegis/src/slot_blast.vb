@@ -84,9 +84,8 @@ Partial Public Class slot_blast
 
 
     ''' <summary>
-    ''' This is a shorter path than AddSelectedBlast: it charges the selected holes and slots
-    ''' (charge collar, plug distance, minimum charge length, stemming), and it creates no blast,
-    ''' list entry or log line.
+    ''' This is a shorter path than AddSelectedBlast. It needs only charge collar, swell factor,
+    ''' plug distance and resolution, and it creates no list entry or log line.
     ''' </summary>
     Private Sub SlotBlast(ByVal sender As Object, ByVal e As EventArgs) Handles AddChargesButton.Click
         ' ValidateInputs passing does not guarantee every value, so each getter below is still
@@ -97,30 +96,30 @@ Partial Public Class slot_blast
         Dim selectedDetonator = GetDetonator()
         Dim chargeCollar = GetChargeCollarFromTextbox()
         If Not chargeCollar.HasValue Then Return
+        Dim swellFactor = GetSwellFactorFromTextbox()
+        If Not swellFactor.HasValue Then Return
         Dim plugDistance = GetPlugDistanceFromTextbox()
         If Not plugDistance.HasValue Then Return
-        Dim minimumChargeLength = GetMinimumChargeLengthFromTextbox()
-        If Not minimumChargeLength.HasValue Then Return
-        Dim stemming = GetStemmingFromTextbox()
-        If Not stemming.HasValue Then Return
+        Dim resultion = GetForwardFlyerResolutionFromTextbox()
+        If Not resultion.HasValue Then Return
 
         Dim selectedHoles = ScenariosTree.GetSelectedHoles()
         Dim selectedSlots = ScenariosTree.GetSelectedSlots()
-        ChargeHoles(selectedExplosive,
-                    selectedPrimer,
-                    selectedDetonator,
-                    selectedHoles,
-                    selectedSlots,
-                    plugDistance.Value,
-                    chargeCollar.Value,
-                    minimumChargeLength.Value,
-                    stemming.Value,
-                    False)
+        BlastFromHolesAndSlots(selectedExplosive,
+                               selectedPrimer,
+                               selectedDetonator,
+                               selectedHoles,
+                               selectedSlots,
+                               swellFactor.Value,
+                               chargeCollar.Value,
+                               plugDistance.Value,
+                               resultion.Value,
+                               False)
     End Sub
 
     ''' <summary>
     ''' Every input is read and checked in order. The first missing value returns before
-    ''' ChargeAndCreateBlast, so the blast list and the log stay unchanged.
+    ''' CreateNewBlast, so the blast list and the log stay unchanged.
     ''' </summary>
     Private Sub AddSelectedBlast(ByVal sender As Object, ByVal e As EventArgs) Handles CreateBlastAndIsosurfaceButton.Click
         If Not (IsExplosiveSelected() AndAlso IsPrimerSelected() AndAlso IsDetonatorSelected()) Then Return
@@ -135,35 +134,38 @@ Partial Public Class slot_blast
         If Not plugDistance.HasValue Then Return
         Dim resultion = GetForwardFlyerResolutionFromTextbox()
         If Not resultion.HasValue Then Return
-        Dim isoDistance = GetForwardFlyerIsoDistanceFromTextbox()
-        If Not isoDistance.HasValue Then Return
+        ' The powder factor goes to CreateNewBlast as returned, without a HasValue check, unlike
+        ' the inputs around it.
+        Dim blastPowderFactor = GetPowderFactor()
         Dim minimumChargeLength = GetMinimumChargeLengthFromTextbox()
         If Not minimumChargeLength.HasValue Then Return
-        ' The intact volume factor plays the rock density's part, as in the other blast buttons.
-        Dim gamma = GetIntactVolumeAdjustmentFactorFromTextbox()
+        Dim delay = GetTimeDelay()
+        If Not delay.HasValue Then Return
+        Dim gamma = GetGamma()
         If Not gamma.HasValue Then Return
+        Dim productive = GetChargeProductive()
+        If Not productive.HasValue Then Return
         Dim stemming = GetStemmingFromTextbox()
         If Not stemming.HasValue Then Return
         Dim color = GetBlastColor()
         Dim selectedHoles = ScenariosTree.GetSelectedHoles()
         Dim selectedSlots = ScenariosTree.GetSelectedSlots()
-        ' ChargeAndCreateBlast reads no target tonnage or tolerance (only the search uses them).
-        Dim newBlast = ChargeAndCreateBlast(selectedExplosive,
-                                            selectedPrimer,
-                                            selectedDetonator,
-                                            selectedHoles,
-                                            selectedSlots,
-                                            plugDistance.Value,
-                                            chargeCollar.Value,
-                                            minimumChargeLength.Value,
-                                            stemming.Value,
-                                            0,
-                                            swellFactor.Value,
-                                            0,
-                                            gamma.Value,
-                                            isoDistance.Value,
-                                            resultion.Value,
-                                            color)
+        Dim newBlast = CreateNewBlast(selectedExplosive,
+                                      selectedPrimer,
+                                      selectedDetonator,
+                                      selectedHoles,
+                                      selectedSlots,
+                                      swellFactor.Value,
+                                      chargeCollar.Value,
+                                      plugDistance.Value,
+                                      resultion.Value,
+                                      blastPowderFactor,
+                                      minimumChargeLength.Value,
+                                      delay.Value,
+                                      gamma.Value,
+                                      productive.Value,
+                                      stemming.Value,
+                                      color)
         ' The blast is listed before its log lines are written, so it stays in the list even if
         ' formatting the log throws.
         BlastListBox.Items.Add(newBlast)
@@ -176,8 +178,7 @@ Partial Public Class slot_blast
                                    volumeBlast,
                                    If(gamma Is Nothing, Nothing, volumeBlast * gamma)))
 
-        ' Mass of explosives over the tonnage logged above.
-        Dim powderFactor = newBlast.MassOfExplosives / (volumeBlast * gamma.Value)
+        Dim powderFactor = GetPowderFactor()
 
         ' The powder factor gets its own log line after the volume and tonnage line.
         LogWrite(String.Format(My.Resources.Dialog_Blast_PF, powderFactor))

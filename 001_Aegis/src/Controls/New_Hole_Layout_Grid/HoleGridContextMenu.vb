@@ -20,6 +20,20 @@ Namespace Controls.New_Hole_Layout_Grid
 		Public Event UpdateBreakthroughFalsePressed(sender As Object, e As EventArgs)
 		Public Event UpdateRodCountPressed(sender As Object, e As EventArgs)
 
+		Public Sub New(allowEdit As Boolean)
+			Me.AllowEdit = allowEdit
+			btnCopy = New ButtonItem(String.Empty, My.Resources.UI_Strings.str_Copy)
+			AddHandler btnCopy.Click, AddressOf OnCopyClick
+			mi = New ButtonItem(String.Empty, My.Resources.UI_Strings.str_Update_Hole_Length) With {.BeginGroup = True}
+			AddHandler mi.Click, AddressOf OnUpdateLength
+			mi2 = New ButtonItem(String.Empty, My.Resources.UI_Strings.str_Rod_Count)
+			AddHandler mi2.Click, AddressOf OnUpdateShootingThickness
+			lblSetBreakthrough = New LabelItem(String.Empty, My.Resources.UI_Strings.str_Set_Breakthrough) With {.BeginGroup = True, .FontBold = True}
+			btnSetBreakthrough = New ButtonItem(String.Empty, My.Resources.UI_Strings.str_Breakthrough)
+			AddSetBreakthroughButtonItems()
+			SubItems.AddRange({btnCopy, mi, mi2, lblSetBreakthrough, btnSetBreakthrough})
+		End Sub
+
 		Public Property AllowEdit As Boolean
 		Private Sub OnUpdateLength(sender As Object, e As EventArgs)
 			RaiseEvent UpdateLengthPressed(sender, e)
