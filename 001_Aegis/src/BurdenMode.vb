@@ -1,6 +1,14 @@
 Public Class BurdenMode
     Inherits ChildFormSuperClass
 
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        ' The radio buttons open on the burden kind now in use.
+        rd_true.Checked = _global.Theme.UseTrueBurdens
+        rd_standard.Checked = Not _global.Theme.UseTrueBurdens
+    End Sub
+
 #Region " Event Handler "
 
     Private Sub btn_OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_OK.Click

@@ -1,5 +1,12 @@
 Public Class CostModelSelector
 
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        ' The saved cost models, folders first, as the manager lists them.
+        CostModelTree1.CreateFilesFromFolder(ProjectConstants.CostModelsPath, CostModelTree1.costModelsNode)
+    End Sub
+
     Public Sub TreeNodeClicked(sender As Object, e As DevComponents.AdvTree.TreeNodeMouseEventArgs) Handles CostModelTree1.NodeClick
         Dim managedItem As CostModelManagedItem = Nothing
 

@@ -95,6 +95,64 @@ Public Class CreateFieldForm2
 
 #End Region
 
+    ''' <summary>
+    ''' The field of a blast, drawn in the viewport; the values saved with OK last time come back.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, blast As Blast, viewport As UU_CAD.CADViewportControl)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _blast = blast
+        _viewport = viewport
+        fieldUsed = blast.Field
+        resolutionKey = "CreateFieldForm2 - Resolution"
+        computeMarginKey = "CreateFieldForm2 - ComputeMargin"
+        fieldTypeKey = "CreateFieldForm2 - FieldType"
+        holmbergCoefficientsKey = "CreateFieldForm2 - HolmbergCoefficients"
+        whiteValuesKey = "CreateFieldForm2 - WhiteValues"
+        a1Key = "CreateFieldForm2 - A1"
+        a2Key = "CreateFieldForm2 - A2"
+        b1Key = "CreateFieldForm2 - B1"
+        b2Key = "CreateFieldForm2 - B2"
+        c1Key = "CreateFieldForm2 - C1"
+        c2Key = "CreateFieldForm2 - C2"
+        computationTypeFields = New Dictionary(Of FieldType, Double)
+        cachedHolmbergCoefficents = New List(Of HolmbergCoefficents)
+
+        Dim saved As String = Nothing
+        If _global.StringMap.TryGetValue(resolutionKey, saved) Then Resolution = Double.Parse(saved, CultureInfo.InvariantCulture)
+        If _global.StringMap.TryGetValue(computeMarginKey, saved) Then ComputeMargin = Double.Parse(saved, CultureInfo.InvariantCulture)
+        If _global.StringMap.TryGetValue(a1Key, saved) Then A1 = Double.Parse(saved, CultureInfo.InvariantCulture)
+        If _global.StringMap.TryGetValue(a2Key, saved) Then A2 = Double.Parse(saved, CultureInfo.InvariantCulture)
+        If _global.StringMap.TryGetValue(b1Key, saved) Then B1 = Double.Parse(saved, CultureInfo.InvariantCulture)
+        If _global.StringMap.TryGetValue(b2Key, saved) Then B2 = Double.Parse(saved, CultureInfo.InvariantCulture)
+        If _global.StringMap.TryGetValue(c1Key, saved) Then C1 = Double.Parse(saved, CultureInfo.InvariantCulture)
+        If _global.StringMap.TryGetValue(c2Key, saved) Then C2 = Double.Parse(saved, CultureInfo.InvariantCulture)
+        ' Both lists are written by OK as a count line, then "décharge:" and the values of one row.
+        If _global.StringMap.TryGetValue(whiteValuesKey, saved) Then
+            For Each line As String In saved.Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(1)
+                Dim parts As String() = line.Substring(line.IndexOf(":"c) + 1).Split(" "c)
+                computationTypeFields(CType(Integer.Parse(parts(0)), FieldType)) = Double.Parse(parts(1), CultureInfo.InvariantCulture)
+            Next
+        End If
+        If _global.StringMap.TryGetValue(holmbergCoefficientsKey, saved) Then
+            For Each line As String In saved.Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(1)
+                Dim parts As String() = line.Substring(line.IndexOf(":"c) + 1).Split(" "c)
+                Dim last As Integer = parts.Length - 1
+                cachedHolmbergCoefficents.Add(New HolmbergCoefficents With {
+                    .Diameter = Double.Parse(parts(0), CultureInfo.InvariantCulture),
+                    .ExplosiveId = String.Join(" ", parts, 1, last - 3),
+                    .K = Double.Parse(parts(last - 2), CultureInfo.InvariantCulture),
+                    .alpha = Double.Parse(parts(last - 1), CultureInfo.InvariantCulture),
+                    .beta = Double.Parse(parts(last), CultureInfo.InvariantCulture)})
+            Next
+        End If
+        holmbergList = New BindingList(Of HolmbergCoefficents)(cachedHolmbergCoefficents.ToList())
+        If _global.StringMap.TryGetValue(fieldTypeKey, saved) Then Field = CType(Integer.Parse(saved, CultureInfo.InvariantCulture), FieldType)
+
+        AddHandler FormClosing, AddressOf CreateFieldForm2_FormClosing
+        AddHandler HelpButtonClicked, AddressOf btnHelp_Click
+    End Sub
+
 #Region "General Properties"
     Public Const RESOLUTION_PROPERTY_IDENTIFIER As String = "Resolution"
     Private _resolution As Double

@@ -12,6 +12,13 @@ Public Class ManageSavedRingSetSettingsForm
 
     Dim _ToBeRestored As IRestorableDataTransferObject
 
+    Public Sub New(globalSettings As GlobalSettings, templates As ObservableCollection(Of IRestorableDataTransferObject))
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        _DTOs = templates
+        updateListView()
+    End Sub
+
 
 #Region "########   子类定制的listitemview  ############"
     Partial Public Class SettingListItem

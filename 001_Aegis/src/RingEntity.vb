@@ -31,6 +31,18 @@ Public Class RingEntity
         Me.RingSet = theRingSet
     End Sub
 
+    ''' <summary>
+    ''' A ring not yet drilled, at a place along the reference line (0 to 1) with its dump,
+    ''' azimuth (radians) and hole direction; the values are kept as the setters keep them.
+    ''' </summary>
+    Public Sub New(location As Double, dump As Double, azimuth As Double, downholes As Boolean)
+        MyBase.New()
+        _lineParameterHMM = Math.Max(0, Math.Min(1, location))
+        _dump = Math.Max(-(Math.PI / 2), Math.Min(Math.PI / 2, dump))
+        _azimuth = azimuth Mod (2 * Math.PI)
+        _downholes = downholes
+    End Sub
+
 #Region "Properties"
 
     Public Const REFERENCE_POINT_PROPERTY_IDENTIFIER = "ReferencePoint"

@@ -21,6 +21,13 @@ Public Class SimpleDelimitedInputTestForm
 
     Dim m_class As DelimitedInputTestClass
 
+    Public Sub New(globalSettings As GlobalSettings)
+        MyBase.New(globalSettings)
+        InitializeComponent()
+        ' Units start as Project, so the setter never runs for them: set the inputs up here.
+        InitializeDoubleInputs()
+    End Sub
+
     Public Sub InitializeDoubleInputs()
 
         Dim _converter As New LengthConverter(Length.Unit.Meter, Length.Unit.Inch)
