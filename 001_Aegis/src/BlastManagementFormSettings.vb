@@ -17,7 +17,7 @@ Public Class BlastManagementFormSettings
     Get
       ' Reading the property never returns Nothing. The first read creates a default set through
       ' the setter, so that read also raises PropertyChanged.
-      If _PlanViewSettings Is Nothing Then PlanViewSettings = New BlastManagementPlanViewSettings
+      If _PlanViewSettings Is Nothing Then Me.PlanViewSettings = New BlastManagementPlanViewSettings
       Return _PlanViewSettings
     End Get
     Set(value As BlastManagementPlanViewSettings)
@@ -32,7 +32,7 @@ Public Class BlastManagementFormSettings
   Public Const PI_RING_VIEW_SETTINGS As String = "RingViewSettings"
   Public Property RingViewSettings As BlastManagementRingViewSettings
     Get
-      If _RingViewSettings Is Nothing Then RingViewSettings = New BlastManagementRingViewSettings
+      If _RingViewSettings Is Nothing Then Me.RingViewSettings = New BlastManagementRingViewSettings
       Return _RingViewSettings
     End Get
     Set(value As BlastManagementRingViewSettings)

@@ -71,7 +71,7 @@ Partial Public Class BlastManagementPlanViewSettings
                 _gridDisplaySettings.XAxisDisplaySettings.AutomaticStepSize = True
                 _gridDisplaySettings.YAxisDisplaySettings.AutomaticStepSize = True
 
-                GridDisplaySettings = _gridDisplaySettings
+                Me.GridDisplaySettings = _gridDisplaySettings
             End If
             Return mGridDisplaySettings
         End Get
@@ -251,7 +251,7 @@ Partial Public Class BlastManagementPlanViewSettings
                 ' The default goes through the setter so the mode-change handler is attached and
                 ' overlay visibility is recomputed. RelativeHoles as the default means overlays
                 ' start hidden. The hole scale is the plan views' default, as in the timing view's.
-                HolePositionSettings = New HolesPositioningSettings With {
+                Me.HolePositionSettings = New HolesPositioningSettings With {
                     .HolePositionMode = HolesPositioningSettings.PositioningType.RelativeHoles,
                     .HoleScale = 10
                     }
@@ -284,7 +284,7 @@ Partial Public Class BlastManagementPlanViewSettings
     Public Property MultiBlastHoleDrawingSettings As RingsetHolesColoredByMultiBlastDrawingSettings
         Get
             If mMultiRingsetBlastHolesDrawingSettings Is Nothing Then
-                MultiBlastHoleDrawingSettings = New RingsetHolesColoredByMultiBlastDrawingSettings()
+                Me.MultiBlastHoleDrawingSettings = New RingsetHolesColoredByMultiBlastDrawingSettings()
             End If
             Return mMultiRingsetBlastHolesDrawingSettings
         End Get
@@ -309,7 +309,7 @@ Partial Public Class BlastManagementPlanViewSettings
     Public Property HolesLabelsStyle As RingsetHoleAndBlastLabelsDisplaySettings
         Get
             If mHolesLabelsStyle Is Nothing Then
-                HolesLabelsStyle = New RingsetHoleAndBlastLabelsDisplaySettings()
+                Me.HolesLabelsStyle = New RingsetHoleAndBlastLabelsDisplaySettings()
             End If
             Return mHolesLabelsStyle
         End Get

@@ -182,7 +182,7 @@ Public Class BlastPlanView
             If _displaySettings Is Nothing Then
                 ' Assigning through the property setter rather than the field makes sure the
                 ' change handlers get attached.
-                DisplaySettings = New BlastManagementPlanViewSettings
+                Me.DisplaySettings = New BlastManagementPlanViewSettings
             End If
             Return _displaySettings
         End Get
@@ -257,7 +257,7 @@ Public Class BlastPlanView
             If _ringsetHolesScreenElement Is Nothing Then
                 ' Assigning through the property setter also applies the hole position
                 ' settings and the blasts.
-                RingsetHolesScreenElement = New BlastColorHolesScreenElement
+                Me.RingsetHolesScreenElement = New BlastColorHolesScreenElement
             End If
             Return _ringsetHolesScreenElement
         End Get

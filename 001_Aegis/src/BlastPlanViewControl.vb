@@ -35,7 +35,7 @@ Public Class BlastPlanViewControl
 			' settings too. Scene must already be a BlastPlanView here, since the setter
 			' dereferences it.
 			If _displaySettings Is Nothing Then
-				DisplaySettings = New BlastManagementPlanViewSettings()
+				Me.DisplaySettings = New BlastManagementPlanViewSettings()
 			End If
 			Return _displaySettings
 		End Get

@@ -26,7 +26,7 @@ Public Class BlastRingViewControl
         Get
             ' The first read goes through the setter, so Scene receives the same default instance.
             ' SceneRenderer must already be a BlastRingView by then, or Scene is Nothing here.
-            If DisplaySettings_ Is Nothing Then DisplaySettings = New BlastManagementRingViewSettings
+            If DisplaySettings_ Is Nothing Then Me.DisplaySettings = New BlastManagementRingViewSettings
             Return DisplaySettings_
         End Get
         Set(value As BlastManagementRingViewSettings)

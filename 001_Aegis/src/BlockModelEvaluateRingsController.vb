@@ -66,10 +66,18 @@ Public Class BlockModelEvaluateRingsController
             End If
             _blockModelLoaded = value
             Me.OnPropertyChanged(UI_Strings.str_BlockModelPath)
+            Me.OnPropertyChanged(NameOf(UACButtonEnabled))
         End Set
     End Property
     Private _blockModelLoaded As Boolean
     Public Const PI_BLOCKMODELLOADED As String = "BlockModelLoaded"
+
+    ''' <summary>The evaluation by the block model's attributes (the view's UAC button) needs the block model's attributes loaded.</summary>
+    Public ReadOnly Property UACButtonEnabled As Boolean
+        Get
+            Return BlockModelLoaded
+        End Get
+    End Property
 
     Public Property BlockModelAttributes As List(Of String)
         Get

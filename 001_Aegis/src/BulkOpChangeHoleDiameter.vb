@@ -4,6 +4,15 @@
 Public Class BulkOpChangeHoleDiameter
     Implements IBulkParameter
 
+    ''' <summary>The diameters of the ring set's drill rig, in the project's units.</summary>
+    Public Sub New(ringSet As RingSet)
+        InitializeComponent()
+        Dim drill = ringSet?.Drill
+        If drill IsNot Nothing Then
+            cmbHoleDiameter.Initialize(drill.AvailableHoleDiameters, Nothing, ringSet.Scenario.Project.Metric)
+        End If
+    End Sub
+
     ''' <summary>
     ''' This panel stores nothing.
     ''' </summary>

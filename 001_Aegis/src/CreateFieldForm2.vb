@@ -149,6 +149,7 @@ Public Class CreateFieldForm2
         holmbergList = New BindingList(Of HolmbergCoefficents)(cachedHolmbergCoefficents.ToList())
         If _global.StringMap.TryGetValue(fieldTypeKey, saved) Then Field = CType(Integer.Parse(saved, CultureInfo.InvariantCulture), FieldType)
 
+        AddHandler Load, AddressOf ComputeButton_Click
         AddHandler FormClosing, AddressOf CreateFieldForm2_FormClosing
         AddHandler HelpButtonClicked, AddressOf btnHelp_Click
     End Sub
@@ -405,6 +406,35 @@ Public Class CreateFieldForm2
             Handles marginUnitNumericDisplayTextbox.Validated
 
         Me.ComputeMargin = marginUnitNumericDisplayTextbox.Value
+    End Sub
+
+    ''' <summary>
+    ''' Readies the form's inputs for the blast: lengths in the project's units, the white value in the
+    ''' units of the field type, one Holmberg row for each explosive and charge diameter of the blast
+    ''' (the coefficients kept from before, else empty for the user to fill) shown in the Holmberg grid.
+    ''' </summary>
+    Private Shared Sub PrepareBlastForComputation(form As CreateFieldForm2, blast As Blast)
+        Dim metric As Boolean = form._global.ActiveProject Is Nothing OrElse form._global.ActiveProject.Metric
+        For Each lengthInput In {form.resolutionUnitNumericDisplayTextbox, form.marginUnitNumericDisplayTextbox}
+            lengthInput.Units = New LengthConverter(Length.Unit.m, Length.Unit.Feet)
+            lengthInput.DisplayBaseUnits = metric
+        Next
+        form.updateFieldComputationUnitConverter()
+
+        If blast IsNot Nothing Then
+            For Each charge In blast.Charges.Where(Function(c) c.Explosive IsNot Nothing)
+                ' Diameters in mm, as the saved rows hold them (the builder's key is Diameter / 2000).
+                Dim diameter As Double = Math.Round(2000 * charge.Radius, 2)
+                Dim explosiveId As String = charge.Explosive.ID
+                If form.holmbergList.Any(Function(hc) hc.ExplosiveId = explosiveId AndAlso Math.Abs(hc.Diameter - diameter) < SMALL_VALUE) Then Continue For
+                form.holmbergList.Add(New HolmbergCoefficents With {.ExplosiveId = explosiveId, .Diameter = diameter})
+            Next
+        End If
+        form.holmbergGridControl.DataSource = form.holmbergList
+        For Each columnName In {"ExplosiveId", "Diameter", "K", "alpha", "beta"}
+            form.holmbergGridControl.PrimaryGrid.Columns.Add(New DevComponents.DotNetBar.SuperGrid.GridColumn(columnName) With {
+                .DataPropertyName = columnName, .ReadOnly = columnName = "ExplosiveId" OrElse columnName = "Diameter"})
+        Next
     End Sub
 
     Private Sub ComputeButton_Click(sender As Object, e As EventArgs)

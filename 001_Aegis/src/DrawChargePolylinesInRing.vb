@@ -41,7 +41,7 @@ Public Class DrawChargePolylinesInRing
             If _settings Is Nothing Then
                 ' Goes through the setter rather than the field, so the default settings also get
                 ' the ReRender handler.
-                Settings = New ChargePolylineDisplaySettings
+                Me.Settings = New ChargePolylineDisplaySettings
             End If
 
             Return _settings

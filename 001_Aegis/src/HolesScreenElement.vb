@@ -50,7 +50,7 @@ Public Class HolesScreenElement
     Private _settings As HolesPositioningSettings
     Public Property Settings As HolesPositioningSettings
         Get
-            If _settings Is Nothing Then Settings = New HolesPositioningSettings()
+            If _settings Is Nothing Then Me.Settings = New HolesPositioningSettings()
             Return _settings
         End Get
         Set(value As HolesPositioningSettings)

@@ -232,7 +232,7 @@ Public Class PlanViewItem
         Get
             ' The default is created through the setter so that the change handler is attached and
             ' the renderer receives its values.
-            If _DimensionAppearance Is Nothing Then DimensionAppearance = New DimensionLinesAppearance
+            If _DimensionAppearance Is Nothing Then Me.DimensionAppearance = New DimensionLinesAppearance
             Return _DimensionAppearance
         End Get
         Set(value As DimensionLinesAppearance)

@@ -24,7 +24,7 @@ Public Class RingMarkers
     Get
       ' Default settings go through the property setter, so the first read raises
       ' PropertyChanged.
-      If m_displaysettings Is Nothing Then DisplaySettings = New RingMarkersDisplaySettings
+      If m_displaysettings Is Nothing Then Me.DisplaySettings = New RingMarkersDisplaySettings
       Return m_displaysettings
     End Get
     Set(value As RingMarkersDisplaySettings)

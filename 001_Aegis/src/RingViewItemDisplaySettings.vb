@@ -143,6 +143,7 @@ Public Class RingViewItemDisplaySettings
   Public Property AdjacentRingSettings() As AdjacentRingsReportItemDisplaySettings
     Get
 
+      If (_AdjacentRingSettings Is Nothing) Then _AdjacentRingSettings = New AdjacentRingsReportItemDisplaySettings
       Return _AdjacentRingSettings
 
     End Get

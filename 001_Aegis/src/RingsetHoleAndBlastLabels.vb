@@ -20,7 +20,7 @@ Public Class RingsetHoleAndBlastLabels
         Get
             ' Assigning through the property, not the field, attaches the change handler and
             ' raises invalidation for the default style too.
-            If _DisplayStyle Is Nothing Then DisplayStyle = New RingsetHoleAndBlastLabelsDisplaySettings
+            If _DisplayStyle Is Nothing Then Me.DisplayStyle = New RingsetHoleAndBlastLabelsDisplaySettings
             Return _DisplayStyle
         End Get
         Set(value As RingsetHoleAndBlastLabelsDisplaySettings)

@@ -33,7 +33,7 @@ Public Class RingsetHoleTimingLabels
             ' gets its change handler. The first read therefore also raises invalidation and a
             ' property change.
             If _DisplayStyle Is Nothing Then
-                DisplayStyle = New RingsetHoleTimingLabelDisplayStyle
+                Me.DisplayStyle = New RingsetHoleTimingLabelDisplayStyle
             End If
             Return _DisplayStyle
         End Get

@@ -25,7 +25,7 @@ Public Class RingsetHolesColoredByExplosive
     Public Property Settings As RingsetHolesColoredByExplosiveDrawingSettings
         Get
             ' Created through the setter so the change handler is attached.
-            If VSettings Is Nothing Then Settings = New RingsetHolesColoredByExplosiveDrawingSettings
+            If VSettings Is Nothing Then Me.Settings = New RingsetHolesColoredByExplosiveDrawingSettings
             Return VSettings
         End Get
         Set(ByVal value As RingsetHolesColoredByExplosiveDrawingSettings)

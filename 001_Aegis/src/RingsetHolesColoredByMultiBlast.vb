@@ -58,7 +58,7 @@ Public Class RingsetHolesColoredByMultiBlast
             If _settings Is Nothing Then
                 ' The default goes through the setter so its PropertyChanged handler is attached
                 ' as well.
-                Settings = New RingsetHolesColoredByMultiBlastDrawingSettings
+                Me.Settings = New RingsetHolesColoredByMultiBlastDrawingSettings
             End If
             Return _settings
         End Get

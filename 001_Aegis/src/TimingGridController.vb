@@ -97,7 +97,7 @@ Public Class TimingGridController
         Get
             ' Goes through the setter so the PropertyChanged handler is attached; assigning the
             ' field directly would miss level and unit changes.
-            If _displaySettings Is Nothing Then DisplaySettings = New TimingGridSettings
+            If _displaySettings Is Nothing Then Me.DisplaySettings = New TimingGridSettings
             Return _displaySettings
         End Get
         Set(value As TimingGridSettings)

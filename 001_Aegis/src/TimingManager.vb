@@ -136,7 +136,7 @@ Partial Public Class TimingManager
             If _settings Is Nothing Then
                 ' Goes through the setter rather than the field so the grid, view and controller
                 ' receive the default settings too.
-                Settings = New TimingManagerSettings
+                Me.Settings = New TimingManagerSettings
             End If
             Return _settings
         End Get

@@ -22,7 +22,7 @@ Public Class TimingManagerSettings
         Get
             ' Created through the setter, so the first read also raises PropertyChanged for
             ' this property.
-            If _gridSettings Is Nothing Then GridSettings = New TimingGridSettings
+            If _gridSettings Is Nothing Then Me.GridSettings = New TimingGridSettings
             Return _gridSettings
         End Get
         Set(value As TimingGridSettings)
@@ -36,7 +36,7 @@ Public Class TimingManagerSettings
     Public Const PI_VIEW_SETTINGS As String = "ViewSettings"
     Public Property ViewSettings As TimingViewSettings
         Get
-            If _viewSettings Is Nothing Then ViewSettings = New TimingViewSettings
+            If _viewSettings Is Nothing Then Me.ViewSettings = New TimingViewSettings
             Return _viewSettings
         End Get
         Set(value As TimingViewSettings)

@@ -155,7 +155,7 @@ Public Class TimingScene
             ' Creating the default through the property setter, not the field, attaches the change
             ' handlers to it.
             If _displaySettings Is Nothing Then
-                DisplaySettings = New TimingViewSettings()
+                Me.DisplaySettings = New TimingViewSettings()
             End If
             Return _displaySettings
         End Get
@@ -208,7 +208,7 @@ Public Class TimingScene
             ' Going through the setter also gives a new element its position settings from
             ' DisplaySettings.
             If _ringsetHolesScreenElement Is Nothing Then
-                RingsetHolesScreenElement = New HolesScreenElement()
+                Me.RingsetHolesScreenElement = New HolesScreenElement()
             End If
             Return _ringsetHolesScreenElement
         End Get

@@ -105,7 +105,7 @@ Partial Public Class slot_blast
         Next
         Dim issm2 As New IsoSurfaceSegmentMesher2(context, orx, ml)
         AddHandler issm2.Progress, AddressOf Me.UpdateProgressBar
-        Dim t As Thread = issm2.IsosurfaceThread(bb, cellsize, r, True)
+        Dim t As Thread = issm2.IsosurfaceThread(bb, r, cellsize, True)
 
         t.Start()
         ' Join blocks the caller until the mesher thread ends, so IsoSurface is read only after it

@@ -59,6 +59,8 @@ Partial Public Class slot_blast
         ' UpdateTree must return the scenario node for the active scenario. Any other node type
         ' makes DirectCast throw InvalidCastException.
         selectedScenario = DirectCast(ringTreeNode, SelectableRingsStopesTree.ScenarioNode).Scenario
+        ' New blasts go into this scenario (CreateBlast).
+        orv = selectedScenario
 
         ' Items are appended without clearing the combo, in the order ItemIDs returns them.
         ' Running this twice would list each product twice.
@@ -78,7 +80,7 @@ Partial Public Class slot_blast
         Next
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         UpdateAndGetTypeParametersFromDialog()
     End Sub
 

@@ -58,7 +58,7 @@ Namespace Aegis.DBAdmin
         <Fact>
         Public Sub OpensOnTheDefaultDatabase()
             Using window = OpenWindow()
-                Dim grid = Member(Of Stroma.Grid.GridControl)(window, "ExplosivesNPGridControl")
+                Dim grid = Member(Of Global.Stroma.Grid.GridControl)(window, "ExplosivesNPGridControl")
                 Assert.Equal(_repository.Explosives.Count, grid.Rows.Count)
                 Assert.NotEqual(0, grid.Rows.Count)
             End Using
@@ -102,7 +102,7 @@ Namespace Aegis.DBAdmin
         Public Sub DeletedRockIsGoneAfterSaving()
             Dim rock = _repository.Rocks.Items.First()
             Using window = OpenWindow()
-                Member(Of Stroma.Grid.GridControl)(window, "RocksNPGridControl").SelectElement(rock)
+                Member(Of Global.Stroma.Grid.GridControl)(window, "RocksNPGridControl").SelectElement(rock)
                 Click(window, "RocksDeleteToolStripMenuItem")
                 Click(window, "SaveButton")
             End Using
@@ -114,9 +114,9 @@ Namespace Aegis.DBAdmin
             Dim rock As New Rock()
             Using calculator As New Global.Aegis.DBAdmin.Calculators.WaveRockCalculatorForm(_global, rock)
                 calculator.Show()
-                Member(Of CalteNor.Common.BindingComponents.UnitNumericDisplayTextbox)(calculator, "DensityTextbox").Value = 2.7
-                Member(Of CalteNor.Common.BindingComponents.UnitNumericDisplayTextbox)(calculator, "PWaveVelocityTextbox").Value = 5000
-                Dim swave = Member(Of CalteNor.Common.BindingComponents.UnitNumericDisplayTextbox)(calculator, "SWaveVelocityTextbox")
+                Member(Of Global.CalteNor.Common.BindingComponents.UnitNumericDisplayTextbox)(calculator, "DensityTextbox").Value = 2.7
+                Member(Of Global.CalteNor.Common.BindingComponents.UnitNumericDisplayTextbox)(calculator, "PWaveVelocityTextbox").Value = 5000
+                Dim swave = Member(Of Global.CalteNor.Common.BindingComponents.UnitNumericDisplayTextbox)(calculator, "SWaveVelocityTextbox")
                 swave.Value = 3000
                 swave.Focus()
                 calculator.ValidateChildren()
@@ -140,7 +140,7 @@ Namespace Aegis.DBAdmin
             Dim rig = _repository.DrillRigs.Items.First()
             Dim count = _repository.DrillRigs.Count
             Using window = OpenWindow()
-                Member(Of Stroma.Grid.GridControl)(window, "DrillRigsNPGridControl").SelectElement(rig)
+                Member(Of Global.Stroma.Grid.GridControl)(window, "DrillRigsNPGridControl").SelectElement(rig)
                 Click(window, "CloneToolStripMenuItem")
             End Using
             ' No licence is held here, so the clone is refused.

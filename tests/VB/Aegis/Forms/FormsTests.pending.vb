@@ -75,13 +75,16 @@ Namespace Aegis.Forms
             Dim button As New DevComponents.DotNetBar.ButtonItem("tool")
             Dim ended As New List(Of Global.Aegis.UIState)
             AddHandler manager.StateEnded, Sub(s) ended.Add(s)
-            manager.AddState(Global.Aegis.NullState.getInstance(), button)
+            ' attach and CurrentState are Friend: the main window's own code reaches them, the test through reflection.
+            Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+            GetType(Global.Aegis.StateManager).GetMethod("attach", flags).Invoke(manager, {Global.Aegis.NullState.getInstance(), button})
+            Dim current = Function() GetType(Global.Aegis.StateManager).GetProperty("CurrentState", flags).GetValue(manager)
 
             button.RaiseClick()
-            Assert.Same(Global.Aegis.NullState.getInstance(), manager.GetCurrentState())
+            Assert.Same(Global.Aegis.NullState.getInstance(), current())
             Assert.True(button.Checked)
             button.RaiseClick()
-            Assert.Null(manager.GetCurrentState())
+            Assert.Null(current())
             Assert.False(button.Checked)
             Assert.Equal({Global.Aegis.NullState.getInstance()}, ended)
         End Sub

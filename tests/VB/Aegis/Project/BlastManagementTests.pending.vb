@@ -1,6 +1,6 @@
 Imports UUBase.Common.Core
 Imports UUBase.Common.Math.Geometry
-Imports AegisProject = Global.Aegis.Project
+Imports AegisProject = Aegis.Project
 
 Namespace Aegis.Project
 
@@ -13,7 +13,7 @@ Namespace Aegis.Project
 
         Private Shared Function NewProjectWithChargedRing(ByRef ring As Ring) As AegisProject
             Dim project As New AegisProject()
-            Dim ringSet As New Global.Aegis.RingSet("Stope 1", Global.Aegis.RingSet.SourceType.Generated)
+            Dim ringSet As New Global.Aegis.RingSet("Stope 1", Global.Aegis.RingSet.SourceType.Generated, referenceLine:=New Global.Aegis.AegisPath({New Point3(0, -1, 0), New Point3(0, 10, 0)}, Color.Black, "Drive", ""))
             project.ActiveScenario.RingSets.Add(ringSet)
             project.ActiveScenario.ActiveRingSet = ringSet
             ring = New Ring("R1") With {.plane = New Plane3(New Point3(0, 0, 0), New Vector3(0, 1, 0))}

@@ -1,8 +1,8 @@
 Imports System.IO
 Imports UUBase.Common.Core
 Imports UUBase.Common.Math.Geometry
-Imports AegisProject = Global.Aegis.Project
-Imports ErrorCodes = Global.UUBase.AbstractUndoableCommand.ErrorCodes
+Imports AegisProject = Aegis.Project
+Imports ErrorCodes = UUBase.AbstractUndoableCommand.ErrorCodes
 
 Namespace Aegis.Project
 
@@ -29,12 +29,12 @@ Namespace Aegis.Project
         ''' <summary>A project whose active scenario holds one ring set of two rings, loaded with ANFO.</summary>
         Private Shared Function NewProjectWithRingSet(ByRef ringSet As Global.Aegis.RingSet) As AegisProject
             Dim project As New AegisProject()
-            ringSet = New Global.Aegis.RingSet("Stope 1", Global.Aegis.RingSet.SourceType.Generated)
+            ringSet = New Global.Aegis.RingSet("Stope 1", Global.Aegis.RingSet.SourceType.Generated, referenceLine:=New Global.Aegis.AegisPath({New Point3(0, -1, 0), New Point3(0, 10, 0)}, Color.Black, "Drive", ""))
             project.ActiveScenario.RingSets.Add(ringSet)
             Dim entities = {New Global.Aegis.RingEntity(ringSet, NewRing("R1", 0)), New Global.Aegis.RingEntity(ringSet, NewRing("R2", 3))}
             For Each re In entities
-                re.LoadingParameters = New UUBase.RingGeneration.LoadingParameters() With {.Explosive = Explosive, .ChargeRadius = 0.04, .MinCollarLength = 1}
-                re.PrimingParameters = New UUBase.RingGeneration.PrimingParameters()
+                re.LoadingParameters = New Global.UUBase.RingGeneration.LoadingParameters() With {.Explosive = Explosive, .ChargeRadius = 0.04, .MinCollarLength = 1}
+                re.PrimingParameters = New Global.UUBase.RingGeneration.PrimingParameters()
             Next
             Dim add As New Global.Aegis.AddRingsToRingsetCommand(entities, ringSet)
             add.Execute()

@@ -1,7 +1,7 @@
 Imports UUBase.Common.Core
 Imports UUBase.Common.Math.Geometry
-Imports AegisRingSet = Global.Aegis.RingSet
-Imports AegisRingEntity = Global.Aegis.RingEntity
+Imports AegisRingSet = Aegis.RingSet
+Imports AegisRingEntity = Aegis.RingEntity
 
 Namespace Aegis.Views
 
@@ -115,11 +115,11 @@ Namespace Aegis.Views
             Dim ringSet = NewRingSet()
             Dim r2 = ringSet.RingEntities(1)
             ' Plan 4 m above the reference line (z = 5): the ring at y = 3 is the line y = 3.
-            Dim plan = Fit(New Global.Aegis.StopeRenderer2D(ringSet.GetPlaneFromElevationOffset(4, Global.Aegis.StopeLayoutControl.ViewType.PlanView, 0), ringSet.RingEntities))
+            Dim plan = Fit(New Global.Aegis.StopeRenderer2D(Global.Aegis.RingsetExtensions.GetPlaneFromElevationOffset(ringSet, 4, Global.Aegis.StopeLayoutControl.ViewType.PlanView, 0), ringSet.RingEntities))
             Dim p = ScreenOf(plan, New Point3(2, 3, 5))
             Assert.Same(r2, plan.GetRingNearest(CInt(p.X), CInt(p.Y)))
             ' Long section 1 m beside the reference line (x = 3): the ring at y = 3 is the upright line y = 3.
-            Dim section = Fit(New Global.Aegis.StopeRenderer2D(ringSet.GetPlaneFromElevationOffset(1, Global.Aegis.StopeLayoutControl.ViewType.LongSection, 0), ringSet.RingEntities))
+            Dim section = Fit(New Global.Aegis.StopeRenderer2D(Global.Aegis.RingsetExtensions.GetPlaneFromElevationOffset(ringSet, 1, Global.Aegis.StopeLayoutControl.ViewType.LongSection, 0), ringSet.RingEntities))
             p = ScreenOf(section, New Point3(3, 3, 5))
             Assert.Same(r2, section.GetRingNearest(CInt(p.X), CInt(p.Y)))
             p = ScreenOf(section, New Point3(3, 1.5, 5))
