@@ -7,6 +7,8 @@ Partial Class Main
     ''' The main window, created by the start with the program's global settings.
     ''' </summary>
     Public Sub New(ByVal globalSettings As GlobalSettings)
+        ' Handlers joined with Handles run while InitializeComponent sets the controls' values (the field slider's).
+        myGlobalSettings = globalSettings
         InitializeComponent()
         Me.GlobalSettings = globalSettings
         myu = globalSettings

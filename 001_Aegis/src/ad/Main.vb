@@ -24,6 +24,15 @@ Friend NotInheritable Class Main
     Private Sub New()
     End Sub
 
+    ' In a method of its own: NativeMethods' registered message is asked of User32 only when a second copy
+    ' starts (Mono, which has no User32, runs that initializer when it compiles the method that reads it).
+    Private Shared Sub PostRegisteredMessage()
+        NativeMethods.PostMessage(New IntPtr(&HFFFF),
+            NativeMethods.RegisteredMessage,
+            IntPtr.Zero,
+            IntPtr.Zero)
+    End Sub
+
     ' The program's entry point (the project's StartupObject).
     Public Shared Sub Main()
         Main2()
@@ -80,10 +89,7 @@ Friend NotInheritable Class Main
 
             ' Posts the program's registered message to every top-level window before this copy
             ' quits. Nothing after this block runs for a second instance.
-            NativeMethods.PostMessage(New IntPtr(&HFFFF),
-                NativeMethods.RegisteredMessage,
-                IntPtr.Zero,
-                IntPtr.Zero)
+            PostRegisteredMessage()
             ' There is no message loop yet, so it is the Return that ends this copy.
             Application.Exit()
             Return

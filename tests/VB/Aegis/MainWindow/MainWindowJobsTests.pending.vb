@@ -11,6 +11,12 @@ Namespace Aegis.MainWindow
     ''' </summary>
     Public Class MainWindowJobsTests
 
+        ' A new scenario is named by a hidden string, which gives nothing back (and a project with a nameless
+        ' scenario can't be written): the tests name it.
+        Shared Sub New()
+            Global.Aegis.Scenario.DEFAULT_PREFIX = "Scenario"
+        End Sub
+
         Private Shared Function NewSettings() As Global.Aegis.GlobalSettings
             Dim settings As New Global.Aegis.GlobalSettings()
             settings.ActiveProject = settings.CreateDefaultProject()

@@ -5,6 +5,12 @@ Namespace Aegis.Project
     ''' <summary>Settings changed, backed up into an archive and restored from it.</summary>
     Public Class BackupRestoreTests
 
+        ' A new scenario is named by a hidden string, which gives nothing back (and a project with a nameless
+        ' scenario can't be written): the tests name it.
+        Shared Sub New()
+            Global.Aegis.Scenario.DEFAULT_PREFIX = "Scenario"
+        End Sub
+
         <Fact>
         Public Sub ChangedSettingsAreRestoredFromTheirBackup()
             Dim work = Path.Combine(Path.GetTempPath(), "aegis-backup-" & Guid.NewGuid().ToString("N"))

@@ -13,6 +13,12 @@ Namespace Aegis.Project
     ''' </summary>
     Public Class ProjectTests
 
+        ' A new scenario is named by a hidden string, which gives nothing back (and a project with a nameless
+        ' scenario can't be written): the tests name it.
+        Shared Sub New()
+            Global.Aegis.Scenario.DEFAULT_PREFIX = "Scenario"
+        End Sub
+
         Private Shared ReadOnly Explosive As New Explosive("ANFO", "ANFO", 850, 3.7, Nothing)
 
         ''' <summary>A ring of three vertical holes 10 m long, 2 m apart, in the plane x = 0.</summary>
@@ -138,13 +144,14 @@ Namespace Aegis.Project
             hole.Charges.Clear()
             hole.Charges.Add(New Charge(hole.Polyline.CloneSection(2.0, 8.0), Explosive, 0.04))
             Dim charge = hole.Charges(0)
-            charge.primingPoints.Add(New PrimingPoint(1.0, charge, Nothing, Nothing, 1, 1))
+            charge.primingPoints.Add(New PrimingPoint(0.5, charge, Nothing, Nothing, 1, 1))
 
             Dim move As New Global.Aegis.Commands.PrimingPoints.UpdatePrimingPointPositionCommand(charge.primingPoints.ToList(), re, 3.0)
             move.Execute()
-            Assert.Equal(3.0, charge.primingPoints(0).relativePosition, 6)
+            ' The new position is a distance from the hole's collar: 3 m is 1 m into the charge that begins at 2 m.
+            Assert.Equal(1.0, charge.primingPoints(0).relativePosition, 6)
             move.Undo()
-            Assert.Equal(1.0, re.Ring.Holes(0).Charges(0).primingPoints(0).relativePosition, 6)
+            Assert.Equal(0.5, re.Ring.Holes(0).Charges(0).primingPoints(0).relativePosition, 6)
         End Sub
 
         <Fact>
