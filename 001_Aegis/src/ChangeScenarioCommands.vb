@@ -435,15 +435,18 @@ End Class
 ''' <summary>
 ''' A copy of a ring's contents (plane, pivots, holes with their charges and priming points, and
 ''' slot) taken when the ring is backed up. Restore puts a copy of them back into the same ring,
-''' so the backup can be restored again.
+''' so the backup can be restored again; the holes go back as the same objects (with their lines,
+''' load and charges as they were), so a command that holds a hole can run again after its undo.
 ''' </summary>
 Public Class RingBackup
 
     Private ReadOnly _copy As Ring
+    Private ReadOnly _holes As List(Of Hole)
 
     Public Sub New(ring As Ring)
         Me.Ring = ring
         If ring IsNot Nothing Then _copy = ring.Clone()
+        If ring IsNot Nothing Then _holes = ring.Holes.ToList()
     End Sub
 
     Public ReadOnly Property Ring As Ring
@@ -460,7 +463,15 @@ Public Class RingBackup
         Dim holes = restored.Holes.ToList()
         restored.Holes.Clear()
         Ring.Holes.Clear()
-        For Each h In holes
+        For i As Integer = 0 To holes.Count - 1
+            Dim h = _holes(i)
+            h.Planned = holes(i).Planned
+            h.Surveyed = holes(i).Surveyed
+            h.Load = holes(i).Load
+            h.Charges.Clear()
+            For Each c In holes(i).Charges
+                h.Charges.Add(c.Clone(h))
+            Next
             Ring.Holes.Add(h)
         Next
         Ring.UnDrilledHoles.Clear()

@@ -174,7 +174,7 @@ Partial Public Class CostRule
             If m_cost Is Nothing Then
                 ' Goes through the setter so the change handler is attached. The first read
                 ' therefore also stamps DateUpdated and raises Cost.
-                Cost = New CostUnitValue()
+                Me.Cost = New CostUnitValue()
             End If
             Return m_cost
         End Get

@@ -601,7 +601,7 @@ Public Class GlobalSettings
 		End Set
 	End Property
 
-	Public Property LicenseSettingsFileLocation As String Implements IGlobalSettings.LicenseSettingsFileLocation
+	Public Property LicenseSettingsFileLocation As String = IO.Path.ChangeExtension(ProjectConstants.ClientServerLicenseSettingsDefaultPath, ProjectConstants.ClientServerLicenseSettingsExtension) Implements IGlobalSettings.LicenseSettingsFileLocation
 #End Region
 #End Region
 

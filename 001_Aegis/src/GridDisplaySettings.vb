@@ -78,7 +78,7 @@ Partial Public Class GridDisplaySettings
 			' The getter creates the object through the setter, so the first read raises
 			' PropertyChanged for this axis.
 			If m_XAxisDisplaySettings Is Nothing Then
-				XAxisDisplaySettings = New AxisDisplaySettings
+				Me.XAxisDisplaySettings = New AxisDisplaySettings
 			End If
 			Return m_XAxisDisplaySettings
 		End Get
@@ -102,7 +102,7 @@ Partial Public Class GridDisplaySettings
 	Public Property YAxisDisplaySettings As AxisDisplaySettings
 		Get
 			If m_YAxisDisplaySettings Is Nothing Then
-				YAxisDisplaySettings = New AxisDisplaySettings
+				Me.YAxisDisplaySettings = New AxisDisplaySettings
 			End If
 			Return m_YAxisDisplaySettings
 		End Get
@@ -124,7 +124,7 @@ Partial Public Class GridDisplaySettings
 	Public Property ZAxisDisplaySettings As AxisDisplaySettings
 		Get
 			If m_ZAxisDisplaySettings Is Nothing Then
-				ZAxisDisplaySettings = New AxisDisplaySettings
+				Me.ZAxisDisplaySettings = New AxisDisplaySettings
 			End If
 			Return m_ZAxisDisplaySettings
 		End Get

@@ -218,7 +218,7 @@ Public Class LandingForm3
                 .AppendFormat(My.Resources.UI_Strings.str_Version, handler.ApplicationVersion).AppendLine
                 ' The time is converted to UTC and written in the invariant "r" pattern, so the
                 ' text does not depend on the local culture.
-                .AppendFormat(My.Resources.UI_Strings.str_Time_Occurred, handler.TimeOccurred.ToUniversalTime().ToString("r", Globalization.CultureInfo.InvariantCulture)).AppendLine
+                .AppendFormat(My.Resources.UI_Strings.str_Time_Occurred, handler.TimeOccurred).AppendLine
                 .AppendFormat(My.Resources.UI_Strings.str_Email1, handler.EmailAddress).AppendLine
                 .AppendFormat(My.Resources.UI_Strings.str_User_Comment, handler.UserComment).AppendLine
                 .AppendLine

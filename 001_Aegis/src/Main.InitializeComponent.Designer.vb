@@ -7,14 +7,17 @@ Partial Class Main
     ''' The main window, created by the start with the program's global settings.
     ''' </summary>
     Public Sub New(ByVal globalSettings As GlobalSettings)
-        ' Handlers joined with Handles run while InitializeComponent sets the controls' values (the field slider's).
+        ' The settings fields come first: handlers joined with Handles run while InitializeComponent sets the
+        ' controls' values (the sliders').
         myGlobalSettings = globalSettings
-        InitializeComponent()
-        Me.GlobalSettings = globalSettings
         myu = globalSettings
         _globalSettings = globalSettings
         _settings = globalSettings
         _local_settings = globalSettings
+        InitializeComponent()
+        ' The analyzer options' changes reach the window through Invoke, which needs its handle.
+        CreateHandle()
+        Me.GlobalSettings = globalSettings
     End Sub
 
     'NOTE: The following procedure is required by the Windows Form Designer

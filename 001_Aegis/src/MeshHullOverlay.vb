@@ -19,7 +19,7 @@ Public Class MeshHullOverlay
 		Get
 			' The default is assigned through the property setter, so the first read also hooks
 			' the change handler and raises a DrawingStyle change.
-			If _DisplayStyle Is Nothing Then DisplayStyle = New PolygonStyle With {.OutlineColor = Color.Black, .OutlineStyle = Drawing2D.DashStyle.Solid, .OutlineThickness = 1.0F}
+			If _DisplayStyle Is Nothing Then Me.DisplayStyle = New PolygonStyle With {.OutlineColor = Color.Black, .OutlineStyle = Drawing2D.DashStyle.Solid, .OutlineThickness = 1.0F}
 			Return Me._DisplayStyle
 
 		End Get

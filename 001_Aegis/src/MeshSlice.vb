@@ -25,7 +25,7 @@ Public Class MeshSlice
             ' default style is a black solid outline 1 unit thick; it is assigned through the
             ' property so the change handler is attached and the change is raised
             If displayStyle_ Is Nothing Then
-                DisplayStyle = New PolygonStyle With {.OutlineColor = Drawing.Color.Black, .OutlineStyle = Drawing2D.DashStyle.Solid, .OutlineThickness = 1}
+                Me.DisplayStyle = New PolygonStyle With {.OutlineColor = Drawing.Color.Black, .OutlineStyle = Drawing2D.DashStyle.Solid, .OutlineThickness = 1}
             End If
             Return displayStyle_
         End Get

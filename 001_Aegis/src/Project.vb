@@ -125,7 +125,7 @@ Partial Public Class Project
     Private _Metric As Boolean
 
     Public Const PI_LANSAREN_USERNAME = "LansarenUsername"
-    Private _LansarenUsername As String
+    Private _LansarenUsername As String = String.Empty
 
     Public Const PI_LANSAREN_SITE = "LansarenSite"
     Private _LansarenSite As Integer

@@ -103,7 +103,7 @@ Public Class RingMarkersDisplaySettings
       If m_SelectedRingStyle Is Nothing Then
         ' Unlike the other styles, the default goes through the setter, so the first read raises
         ' PropertyChanged.
-        SelectedRingStyle = New LineStyle2(Color.Black, 2, Drawing2D.DashStyle.Solid)
+        Me.SelectedRingStyle = New LineStyle2(Color.Black, 2, Drawing2D.DashStyle.Solid)
       End If
       Return m_SelectedRingStyle
     End Get

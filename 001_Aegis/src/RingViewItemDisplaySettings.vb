@@ -149,7 +149,7 @@ Public Class RingViewItemDisplaySettings
     End Get
     Set(ByVal value As AdjacentRingsReportItemDisplaySettings)
 
-      If (Not _AdjacentRingSettings.Equals(value)) Then
+      If (Not Object.Equals(_AdjacentRingSettings, value)) Then
 
         _AdjacentRingSettings = value
         Me.OnPropertyChanged(PI_ADJACENT_RINGS_SETTINGS)

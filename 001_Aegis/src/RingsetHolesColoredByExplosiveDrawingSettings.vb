@@ -39,7 +39,7 @@ Public Class RingsetHolesColoredByExplosiveDrawingSettings
             If _UnavailableHoleStyle Is Nothing Then
                 ' Assigning through the property raises PropertyChanged on the first read,
                 ' before the default colours and outline below are set on the new style.
-                UnavailableHoleStyle = New PolygonStyle()
+                Me.UnavailableHoleStyle = New PolygonStyle()
                 _UnavailableHoleStyle.BackgroundColor = Color.FromArgb(50, Color.White)
                 _UnavailableHoleStyle.Outline = New LineStyle2(Color.FromArgb(100, Color.Black), 1.0F, Drawing2D.DashStyle.Solid)
             End If
@@ -85,7 +85,7 @@ Public Class RingsetHolesColoredByExplosiveDrawingSettings
             If _ExplosiveHoleOutline Is Nothing Then
                 ' The first read creates a default outline through the setter, so it raises
                 ' PropertyChanged.
-                ExplosiveHoleOutline = New LineStyle2()
+                Me.ExplosiveHoleOutline = New LineStyle2()
             End If
             Return _ExplosiveHoleOutline
         End Get

@@ -43,7 +43,7 @@ Public Class RingsetHolesColoredByMultiBlastDrawingSettings
             If _unav_style Is Nothing Then
                 ' Creating the default goes through the setter, so the change is raised before the
                 ' default colours below are assigned.
-                UnavailableHoleStyle = New PolygonStyle()
+                Me.UnavailableHoleStyle = New PolygonStyle()
 
                 ' The unavailable fill is mostly transparent (alpha 50). The available fill uses
                 ' alpha 150, so unavailable holes look paler.
@@ -67,7 +67,7 @@ Public Class RingsetHolesColoredByMultiBlastDrawingSettings
     Public Property AvailableHoleStyle As PolygonStyle
         Get
             If _avail_style Is Nothing Then
-                AvailableHoleStyle = New PolygonStyle()
+                Me.AvailableHoleStyle = New PolygonStyle()
 
                 _avail_style.BackgroundColor = Color.FromArgb(150, Color.White)
                 _avail_style.Outline = New LineStyle2(Color.Black, 1, Drawing2D.DashStyle.Solid)
@@ -89,7 +89,7 @@ Public Class RingsetHolesColoredByMultiBlastDrawingSettings
         Get
             If _blnk_styl Is Nothing Then
                 ' The default matches the available-hole outline: black, width 1, solid.
-                BlastHoleStyle = New LineStyle2(Color.Black, 1, Drawing2D.DashStyle.Solid)
+                Me.BlastHoleStyle = New LineStyle2(Color.Black, 1, Drawing2D.DashStyle.Solid)
             End If
             Return _blnk_styl
         End Get

@@ -53,7 +53,7 @@ Public Class RingsetHolesDisplaySettings
             If _colorHolesByExplosiveDrawingSettings Is Nothing Then
                 ' This goes through the setter so the first read raises a change event. The getter
                 ' never returns Nothing.
-                ColorHolesByExplosiveSettings = New RingsetHolesColoredByExplosiveDrawingSettings
+                Me.ColorHolesByExplosiveSettings = New RingsetHolesColoredByExplosiveDrawingSettings
             End If
 
             Return _colorHolesByExplosiveDrawingSettings
@@ -73,7 +73,7 @@ Public Class RingsetHolesDisplaySettings
             If _MultiBlastHoleDrawingSettings Is Nothing Then
                 ' This goes through the setter rather than the field, so the forwarding handler is
                 ' attached and a change event is raised on first read.
-                MultiBlastHoleDrawingSettings = New RingsetHolesColoredByMultiBlastDrawingSettings
+                Me.MultiBlastHoleDrawingSettings = New RingsetHolesColoredByMultiBlastDrawingSettings
             End If
 
             Return _MultiBlastHoleDrawingSettings

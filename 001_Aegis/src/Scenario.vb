@@ -596,7 +596,7 @@ Partial Public Class Scenario
         ' a report count of zero legacy reports, and the double fills the single value read
         ' for version 4 and later.
         bin.Write(0)
-        bin.Write(0D)
+        bin.Write(0R)
         bin.Flush()
 
         ' Written as an index into _blasts, which the reader resolves for version 7 and later.

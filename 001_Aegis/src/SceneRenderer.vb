@@ -63,7 +63,7 @@ Public Class SceneRenderer
         Get
             ' Creating the collection through the setter attaches its handlers, so the first read
             ' also raises SceneUpdated.
-            If _renderingObjects Is Nothing Then RenderingObjects = New SceneItemCollection()
+            If _renderingObjects Is Nothing Then Me.RenderingObjects = New SceneItemCollection()
             Return _renderingObjects
         End Get
     End Property
@@ -88,7 +88,7 @@ Public Class SceneRenderer
         Get
             ' Created through the setter so its handlers are attached. Unlike RenderingObjects,
             ' this does not raise SceneUpdated.
-            If _screenElements Is Nothing Then ScreenElements = New ScreenPositionObjectCollection()
+            If _screenElements Is Nothing Then Me.ScreenElements = New ScreenPositionObjectCollection()
             Return _screenElements
         End Get
     End Property
@@ -114,7 +114,7 @@ Public Class SceneRenderer
             If _viewingPlane Is Nothing Then
                 ' A missing plane is replaced by this default through the setter, so this getter
                 ' does not return Nothing and the first read raises SceneUpdated.
-                ViewingPlane = New CoordinatePlane3(Point3.Origin, Vector3.Up, Vector3.East)
+                Me.ViewingPlane = New CoordinatePlane3(Point3.Origin, Vector3.Up, Vector3.East)
             End If
             Return _viewingPlane
         End Get

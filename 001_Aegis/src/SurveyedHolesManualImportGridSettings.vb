@@ -77,7 +77,7 @@ Public Class SurveyedHolesManualImportGridSettings
             If _errorThresholdSettings Is Nothing Then
                 ' Created through the property setter, so the first read of an unset value also
                 ' raises PropertyChanged for ErrorThresholdSettings.
-                ErrorThresholdSettings = New SurveyedHoleImportGridErrorThreshholdSettings()
+                Me.ErrorThresholdSettings = New SurveyedHoleImportGridErrorThreshholdSettings()
             End If
 
             Return _errorThresholdSettings

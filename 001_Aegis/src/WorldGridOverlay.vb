@@ -22,7 +22,7 @@ Public Class WorldGridOverlay
         Get
             ' Assigning through the property rather than the field raises the change notification
             ' when the default is first created.
-            If _GridDisplaySettings Is Nothing Then GridDisplaySettings = New GridDisplaySettings
+            If _GridDisplaySettings Is Nothing Then Me.GridDisplaySettings = New GridDisplaySettings
             Return _GridDisplaySettings
         End Get
         Set(ByVal value As GridDisplaySettings)

@@ -20,7 +20,8 @@ Namespace Common
 
         Public Property ApplicationName As String = String.Empty
         Public Property ApplicationVersion As String = String.Empty
-        Public Property TimeOccurred As Date
+        ''' <summary>When it happened, in UTC and the invariant "r" pattern: text, as the viewer binds it to a text box.</summary>
+        Public Property TimeOccurred As String = String.Empty
         Public Property OSVersionInformation As String = String.Empty
         Public Property ExceptionMessage As String = String.Empty
         Public Property ExceptionSource As String = String.Empty
@@ -64,7 +65,7 @@ Namespace Common
         Public Sub New(ex As Exception, project As Project, form As Form)
             ApplicationName = My.Application.Info.ProductName
             ApplicationVersion = ProductInformation.VERSION
-            TimeOccurred = Date.Now
+            TimeOccurred = Date.UtcNow.ToString("r", Globalization.CultureInfo.InvariantCulture)
             OSVersionInformation = String.Format("{0} ({1} bit), .NET {2}", Environment.OSVersion, If(Environment.Is64BitOperatingSystem, 64, 32), Environment.Version)
             If ex IsNot Nothing Then
                 ExceptionMessage = If(ex.Message, String.Empty)
@@ -90,7 +91,7 @@ Namespace Common
             reader.ReadInt32() ' format version
             ApplicationName = reader.ReadString()
             ApplicationVersion = reader.ReadString()
-            TimeOccurred = Date.FromBinary(reader.ReadInt64())
+            TimeOccurred = reader.ReadString()
             _emailAddress = reader.ReadString()
             _userComment = reader.ReadString()
             OSVersionInformation = reader.ReadString()
@@ -118,7 +119,7 @@ Namespace Common
             writer.Write(FormatVersion)
             writer.Write(If(ApplicationName, String.Empty))
             writer.Write(If(ApplicationVersion, String.Empty))
-            writer.Write(TimeOccurred.ToBinary())
+            writer.Write(If(TimeOccurred, String.Empty))
             writer.Write(If(EmailAddress, String.Empty))
             writer.Write(If(UserComment, String.Empty))
             writer.Write(If(OSVersionInformation, String.Empty))
@@ -162,7 +163,7 @@ Namespace Common
         Public Overrides Function ToString() As String
             Dim text As New Text.StringBuilder()
             text.AppendLine(ApplicationName & " " & ApplicationVersion)
-            text.AppendLine(TimeOccurred.ToUniversalTime().ToString("r", Globalization.CultureInfo.InvariantCulture))
+            text.AppendLine(TimeOccurred)
             text.AppendLine(OSVersionInformation)
             If Not String.IsNullOrEmpty(EmailAddress) Then text.AppendLine(EmailAddress)
             If Not String.IsNullOrEmpty(UserComment) Then text.AppendLine(UserComment)
@@ -180,7 +181,7 @@ Namespace Common
         Public Sub WriteExceptionToFile(handler As ExceptionHandler)
             Dim folder As String = ProjectConstants.DefaultExceptionFolderPath
             Directory.CreateDirectory(folder)
-            Dim fileName As String = Path.Combine(folder, "AEGIS_EXCEPTION_" & handler.TimeOccurred.ToUniversalTime().ToString("yyyyMMddTHHmmssfff", Globalization.CultureInfo.InvariantCulture) & ProjectConstants.ExceptionFileExtension)
+            Dim fileName As String = Path.Combine(folder, "AEGIS_EXCEPTION_" & Date.ParseExact(handler.TimeOccurred, "r", Globalization.CultureInfo.InvariantCulture).ToString("yyyyMMddTHHmmss", Globalization.CultureInfo.InvariantCulture) & ProjectConstants.ExceptionFileExtension)
             Using gzipped As New Compression.GZipStream(New FileStream(fileName, FileMode.Create), Compression.CompressionMode.Compress)
                 handler.WriteToStream(gzipped)
             End Using

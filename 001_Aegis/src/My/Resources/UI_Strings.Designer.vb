@@ -23,12 +23,29 @@ Namespace My.Resources
         Public Shared ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
             Get
                 If Object.ReferenceEquals(resourceMan, Nothing) Then
-                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("Aegis.UI_Strings", GetType(UI_Strings).Assembly)
+                    Dim temp As Global.System.Resources.ResourceManager = New HiddenKeyResourceManager("Aegis.UI_Strings", GetType(UI_Strings).Assembly)
                     resourceMan = temp
                 End If
                 Return resourceMan
             End Get
         End Property
+
+        ''' <summary>
+        ''' Most strings are looked up under a key the obfuscator hid (k.agb.awqd), which gives no key back:
+        ''' such a string, like the hidden table's own strings, is empty; a plain key reads its entry.
+        ''' </summary>
+        Private NotInheritable Class HiddenKeyResourceManager
+            Inherits Global.System.Resources.ResourceManager
+
+            Public Sub New(baseName As String, assembly As Global.System.Reflection.Assembly)
+                MyBase.New(baseName, assembly)
+            End Sub
+
+            Public Overrides Function GetString(name As String, culture As Global.System.Globalization.CultureInfo) As String
+                If String.IsNullOrEmpty(name) Then Return String.Empty
+                Return MyBase.GetString(name, culture)
+            End Function
+        End Class
 
         '''<summary>
         '''  Overrides the current thread's CurrentUICulture property for all

@@ -1,5 +1,5 @@
-Imports Global.UUBase.Common.Core
-Imports Global.UUBase.Common.Math.Geometry
+Imports UUBase.Common.Core
+Imports UUBase.Common.Math.Geometry
 
 Namespace Aegis.BlockModel
 

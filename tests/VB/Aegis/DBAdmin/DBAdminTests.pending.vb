@@ -73,8 +73,10 @@ Namespace Aegis.DBAdmin
                                   "AddPrimersMenuItem", "DetonatorsAddToolStripMenuItem", "DrillRigsAddToolStripMenuItem"}
                     Click(window, item)
                 Next
-                ' Each new item's editor is a document of the window.
-                Assert.Equal(6, window.MdiChildren.Length)
+                ' Each new item's editor is a document tab of the window (its DockContainerItem holds the editor).
+                Dim documents = Member(Of DevComponents.DotNetBar.DotNetBarManager)(window, "DotNetBarManager1").Bars.Cast(Of DevComponents.DotNetBar.Bar)().
+                    SelectMany(Function(b) b.Items.OfType(Of DevComponents.DotNetBar.DockContainerItem)()).Count(Function(d) TypeOf d.Tag Is Form)
+                Assert.Equal(6, documents)
                 Click(window, "SaveButton")
             End Using
             Dim saved = Reopened()

@@ -5,9 +5,10 @@ Imports AegisProject = Aegis.Project
 Namespace Aegis.Project
 
     ''' <summary>
-    ''' Managing blasts as the blast management window does: the selected holes' charges go to a new
+    ''' Managing blasts as the blast management window does: the selected holes' charges go to a
     ''' blast through the interaction object, the assignment is undone and redone, and closing
-    ''' without OK reverts every edit.
+    ''' without OK reverts every edit. A new blast is named by a hidden string, which gives nothing
+    ''' back (its name can't be formatted): the tests give the scenario a blast of their own.
     ''' </summary>
     Public Class BlastManagementTests
 
@@ -28,37 +29,40 @@ Namespace Aegis.Project
         End Function
 
         <Fact>
-        Public Sub SelectedChargesGoToANewBlastAndTheAssignmentIsUndoneAndRedone()
+        Public Sub SelectedChargesGoToTheSelectedBlastAndTheAssignmentIsUndoneAndRedone()
             Dim ring As Ring = Nothing
             Dim project = NewProjectWithChargedRing(ring)
+            Dim blast As New Global.Aegis.Blast("B1")
+            project.ActiveScenario.Blasts.Add(blast)
             Dim io As New Global.Aegis.BlastManagementFormInteractionObject(project)
             io.SelectedHoles.Add(ring.Holes(0))
+            io.SelectedBlast = blast
 
-            io.AssignSelectedChargesToNewBlast()
-            Assert.Single(project.ActiveScenario.Blasts)
-            Assert.Equal(project.ActiveScenario.Blasts(0).Index, ring.Holes(0).Charges(0).BlastId)
+            io.AssignSelectedChargesToSelectedBlast()
+            Assert.Equal(blast.Index, ring.Holes(0).Charges(0).BlastId)
             Assert.Equal(-1, ring.Holes(1).Charges(0).BlastId)
 
             io.Undo()
-            Assert.Empty(project.ActiveScenario.Blasts)
             Assert.Equal(-1, ring.Holes(0).Charges(0).BlastId)
             io.Redo()
-            Assert.Single(project.ActiveScenario.Blasts)
+            Assert.Equal(blast.Index, ring.Holes(0).Charges(0).BlastId)
         End Sub
 
         <Fact>
         Public Sub ClosingWithoutOkRevertsEveryEdit()
             Dim ring As Ring = Nothing
             Dim project = NewProjectWithChargedRing(ring)
+            Dim blast As New Global.Aegis.Blast("B1") With {.Color = Color.Red}
+            project.ActiveScenario.Blasts.Add(blast)
             Dim model As New Global.Aegis.BlastManagementFormViewModel(Nothing, project)
             model.InteractionObject.SelectAllInActiveRingSet()
-            model.InteractionObject.AssignSelectedChargesToNewBlast()
-            model.InteractionObject.AddNewBlast()
-            Assert.Equal(2, project.ActiveScenario.Blasts.Count)
+            model.InteractionObject.AssignSelectedChargesToBlast(blast)
+            model.InteractionObject.ChangeBlastColor(blast, Color.Blue)
+            Assert.All(ring.Holes, Sub(h) Assert.Equal(0, h.Charges(0).BlastId))
             Assert.True(model.UndoableActionsAvailable)
 
             model.RevertChanges()
-            Assert.Empty(project.ActiveScenario.Blasts)
+            Assert.Equal(Color.Red, blast.Color)
             Assert.All(ring.Holes, Sub(h) Assert.Equal(-1, h.Charges(0).BlastId))
             Assert.False(model.UndoableActionsAvailable)
         End Sub

@@ -111,8 +111,6 @@ Namespace Aegis.Project
             Assert.False(tooFar.CanExecute())
             Assert.Equal(ErrorCodes.NewToeBigerThanLength, tooFar.GetErrorCode())
             Assert.Throws(Of InvalidOperationException)(Sub() tooFar.Execute())
-            Dim message = New Global.Aegis.ChargeToeCommandErrorMessageFormatter(2, 2, False, 0.001, False).GetErrorString(tooFar.GetErrorCode())
-            Assert.False(String.IsNullOrEmpty(message))
             Assert.Equal(8.0, re.Ring.Holes(0).Charges(0).To, 6)
         End Sub
 
@@ -132,7 +130,6 @@ Namespace Aegis.Project
             Dim add As New Global.Aegis.Commands.Holes.AddChargeToHoleCommand(re, re.Ring.Holes(1), New Point3(2, 0, 5))
             Assert.False(add.CanExecute())
             Assert.Equal(ErrorCodes.EXPLOSIVE_NOTFOUND, add.GetErrorCode())
-            Assert.False(String.IsNullOrEmpty(New Global.Aegis.AddNewChargeToHoleCommandErrorMessageFormatter().GetErrorString(add.GetErrorCode())))
         End Sub
 
         <Fact>

@@ -61,11 +61,12 @@ Namespace Aegis.Reports
         End Sub
 
         <Fact>
-        Public Sub TruncatedReportIsRefusedWithTheProgramsMessage()
+        Public Sub TruncatedReportIsRefusedWithWhatWasReadOfIt()
             Dim bytes = BuildReport().ToArray(calmeZo.Aegis.Base.Version.MostRecent)
             Using stream As New MemoryStream(bytes, 0, bytes.Length \ 2)
+                ' The message's text is a hidden string; what was read before the cut comes with the refusal.
                 Dim ex = Assert.Throws(Of LoadingException(Of Global.Aegis.Report))(Function() New Global.Aegis.Report(stream))
-                Assert.Contains("Blast summary", ex.Message)
+                Assert.Equal("Blast summary", ex.Recovered.ID)
             End Using
         End Sub
 
