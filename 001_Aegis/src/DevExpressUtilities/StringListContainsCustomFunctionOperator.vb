@@ -18,7 +18,7 @@ Public Class StringListContainsCustomFunctionOperator
 	End Sub
 
 	<MethodImpl(MethodImplOptions.NoInlining)>
-	Private Sub New()
+	Protected Sub New()
 	End Sub
 
 	Public ReadOnly Property Category As FunctionCategory Implements ICustomFunctionDisplayAttributes.Category
@@ -28,7 +28,7 @@ Public Class StringListContainsCustomFunctionOperator
 		End Get
 	End Property
 
-	Public ReadOnly Property Description As String Implements ICustomFunctionDisplayAttributes.Description
+	Public Overridable ReadOnly Property Description As String Implements ICustomFunctionDisplayAttributes.Description
 		<MethodImpl(MethodImplOptions.NoInlining)>
 		Get
 			Return Localizable.Common.str_filters_a_list_of_string_based_on_if_it_contains
@@ -51,7 +51,7 @@ Public Class StringListContainsCustomFunctionOperator
 		End Get
 	End Property
 
-	Public ReadOnly Property DisplayName As String Implements ICustomFunctionDisplayAttributes.DisplayName
+	Public Overridable ReadOnly Property DisplayName As String Implements ICustomFunctionDisplayAttributes.DisplayName
 		<MethodImpl(MethodImplOptions.NoInlining)>
 		Get
 			Return Localizable.Common.str_contain
@@ -65,7 +65,7 @@ Public Class StringListContainsCustomFunctionOperator
 		End Get
 	End Property
 
-	Public ReadOnly Property Name As String Implements ICustomFunctionDisplayAttributes.Name
+	Public Overridable ReadOnly Property Name As String Implements ICustomFunctionDisplayAttributes.Name
 		<MethodImpl(MethodImplOptions.NoInlining)>
 		Get
 			Return FunctionName
@@ -99,7 +99,7 @@ Public Class StringListContainsCustomFunctionOperator
 	End Function
 
 	<MethodImpl(MethodImplOptions.NoInlining)>
-	Public Function Evaluate(ParamArray operands As Object()) As Object Implements ICustomFunctionDisplayAttributes.Evaluate
+	Public Overridable Function Evaluate(ParamArray operands As Object()) As Object Implements ICustomFunctionDisplayAttributes.Evaluate
 		Dim firstString As String
 		If Not Me.IsValidOperandCount(operands.Count()) Then
 			Return False

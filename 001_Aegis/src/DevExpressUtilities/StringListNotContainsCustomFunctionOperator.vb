@@ -1,72 +1,35 @@
 Imports System.Linq
-Imports System.ComponentModel
 Imports System.Runtime.CompilerServices
 Imports DevExpress.Data.Filtering
-Imports System.Collections.Generic
 Imports calmeZo.GlobalResources
 
 Namespace DevExpressUtilities
 ''' <summary>The filter function "does not contain" of the conditional style grids, the opposite of StringListContainsCustomFunctionOperator.</summary>
 Public Class StringListNotContainsCustomFunctionOperator
-	Implements ICustomFunctionDisplayAttributes
+	Inherits StringListContainsCustomFunctionOperator
 
-	Public Shared ReadOnly FunctionName As String
-	Public Shared ReadOnly Instance As StringListNotContainsCustomFunctionOperator
-	<MethodImpl(MethodImplOptions.NoInlining)>
-	Shared Sub New()
-		FunctionName = "StringListNotContains"
-		Instance = New StringListNotContainsCustomFunctionOperator()
-	End Sub
+	Public Shared Shadows ReadOnly FunctionName As String = "StringListNotContains"
+	Public Shared Shadows ReadOnly Instance As New StringListNotContainsCustomFunctionOperator()
 
 	<MethodImpl(MethodImplOptions.NoInlining)>
 	Private Sub New()
 	End Sub
 
-	Public ReadOnly Property Category As FunctionCategory Implements ICustomFunctionDisplayAttributes.Category
-		<MethodImpl(MethodImplOptions.NoInlining)>
-		Get
-			Return FunctionCategory.Text
-		End Get
-	End Property
-
-	Public ReadOnly Property Description As String Implements ICustomFunctionDisplayAttributes.Description
+	Public Overrides ReadOnly Property Description As String
 		<MethodImpl(MethodImplOptions.NoInlining)>
 		Get
 			Return Localizable.Common.str_filters_a_list_of_string_based_on_if_it_does_not
 		End Get
 	End Property
 
-	Public ReadOnly Property MaxOperandCount As Integer Implements ICustomFunctionDisplayAttributes.MaxOperandCount
-		<MethodImpl(MethodImplOptions.NoInlining)>
-		Get
-			' From 2 to 20 operands: the list text plus 1 to 19 values, all of which must be
-			' present.
-			Return 20
-		End Get
-	End Property
-
-	Public ReadOnly Property MinOperandCount As Integer Implements ICustomFunctionDisplayAttributes.MinOperandCount
-		<MethodImpl(MethodImplOptions.NoInlining)>
-		Get
-			Return 2
-		End Get
-	End Property
-
-	Public ReadOnly Property DisplayName As String Implements ICustomFunctionDisplayAttributes.DisplayName
+	Public Overrides ReadOnly Property DisplayName As String
 		<MethodImpl(MethodImplOptions.NoInlining)>
 		Get
 			Return Localizable.Common.str_do_not_contain
 		End Get
 	End Property
 
-	Public ReadOnly Property Image As Object Implements ICustomFunctionDisplayAttributes.Image
-		<MethodImpl(MethodImplOptions.NoInlining)>
-		Get
-			Return Nonlocalizable.GUI.checkmark_16x16
-		End Get
-	End Property
-
-	Public ReadOnly Property Name As String Implements ICustomFunctionDisplayAttributes.Name
+	Public Overrides ReadOnly Property Name As String
 		<MethodImpl(MethodImplOptions.NoInlining)>
 		Get
 			Return FunctionName
@@ -74,58 +37,28 @@ Public Class StringListNotContainsCustomFunctionOperator
 	End Property
 
 	<MethodImpl(MethodImplOptions.NoInlining)>
-	Public Shared Sub Register()
-		Dim function_op As CriteriaOperator = CriteriaOperator.GetCustomFunction(FunctionName)
-		' Registers only when nothing is registered under this name yet, so repeated calls add the
-		' function once.
-		If function_op Is Nothing Then
+	Public Shared Shadows Sub Register()
+		' Registers only when nothing is registered under this name yet.
+		If CriteriaOperator.GetCustomFunction(FunctionName) Is Nothing Then
 			CriteriaOperator.RegisterCustomFunction(Instance)
 		End If
 	End Sub
 
 	<MethodImpl(MethodImplOptions.NoInlining)>
-	Public Shared Function UnRegister() As Boolean
+	Public Shared Shadows Function UnRegister() As Boolean
 		Return CriteriaOperator.UnregisterCustomFunction(Instance)
 	End Function
 
+	''' <summary>
+	''' True when none of the values stands as a line of the list: each value alone is not contained.
+	''' Too few or too many operands, or a null, empty or non-string one, give False, as for "contains".
+	''' </summary>
 	<MethodImpl(MethodImplOptions.NoInlining)>
-	Public Function IsValidOperandCount(count As Integer) As Boolean Implements ICustomFunctionDisplayAttributes.IsValidOperandCount
-		Return (count >= Me.MinOperandCount) AndAlso (count <= Me.MaxOperandCount)
-	End Function
-
-	<MethodImpl(MethodImplOptions.NoInlining)>
-	Public Function IsValidOperandType(operandIndex As Integer, operandCount As Integer, type As Type) As Boolean Implements ICustomFunctionDisplayAttributes.IsValidOperandType
-		' Every operand, at any position, must be a string.
-		Return type Is GetType(String)
-	End Function
-
-	<MethodImpl(MethodImplOptions.NoInlining)>
-	Public Function Evaluate(ParamArray operands As Object()) As Object Implements ICustomFunctionDisplayAttributes.Evaluate
-		Dim firstString As String
-		If Not Me.IsValidOperandCount(operands.Count()) Then
+	Public Overrides Function Evaluate(ParamArray operands As Object()) As Object
+		If Not Me.IsValidOperandCount(operands.Count()) OrElse operands.Any(Function(x) x Is Nothing OrElse x.ToString() = String.Empty OrElse TypeOf (x) IsNot String) Then
 			Return False
 		End If
-		'First parameter
-		Dim parameters_set As Object = operands(0)
-		Dim parameters As List(Of Object) = operands.Skip(1).ToList()
-
-
-		' Any null, empty or non-string operand, including the list itself, makes the result False
-		' rather than raising an error.
-		If operands.Any(Function(x) x Is Nothing OrElse x.ToString() = String.Empty OrElse TypeOf (x) IsNot String) Then
-			Return False
-		End If
-
-		firstString = parameters_set.ToString.ToLowerInvariant()
-		' The opposite of StringListContains: True when none of the values stands as a line of the
-		' list (each value lowercased and followed by a newline, searched in the lowercased list).
-		Return Not parameters.Where(Function(x) x IsNot Nothing).Select(Function(x) String.Format("{0}{1}", x.ToString().ToLowerInvariant(), Environment.NewLine)).Any(Function(x) firstString.Contains(x))
-
-	End Function
-
-	<MethodImpl(MethodImplOptions.NoInlining)>
-	Public Function ResultType(ParamArray operands As Type()) As Type Implements ICustomFunctionDisplayAttributes.ResultType
-		Return GetType(Boolean)
+		Return operands.Skip(1).All(Function(x) Not CBool(MyBase.Evaluate(operands(0), x)))
 	End Function
 
 End Class
