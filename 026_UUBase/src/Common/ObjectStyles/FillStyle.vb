@@ -98,27 +98,11 @@ Namespace Common.ObjectStyles
             Dim other = TryCast(obj, FillStyle)
             If other Is Nothing Then Return False
             Return _backgroundColor.ToArgb() = other._backgroundColor.ToArgb() AndAlso _hatchColor.ToArgb() = other._hatchColor.ToArgb() _
-                AndAlso SamePattern(_hatchPattern, other._hatchPattern)
+                AndAlso calmeZo.Utilities.EqualityComparers.BitmapEqualityComparer.Equals(_hatchPattern, other._hatchPattern)
         End Function
 
         Public Overrides Function GetHashCode() As Integer
             Return _backgroundColor.ToArgb() Xor _hatchColor.ToArgb()
-        End Function
-
-        ''' <summary>
-        ''' Two patterns are the same when both are missing, or of one size with the same pixels
-        ''' (any two fully transparent pixels being the same).
-        ''' </summary>
-        Private Shared Function SamePattern(a As Bitmap, b As Bitmap) As Boolean
-            If a Is b Then Return True
-            If a Is Nothing OrElse b Is Nothing OrElse a.Size <> b.Size Then Return False
-            For y = 0 To a.Height - 1
-                For x = 0 To a.Width - 1
-                    Dim pa = a.GetPixel(x, y), pb = b.GetPixel(x, y)
-                    If pa.ToArgb() <> pb.ToArgb() AndAlso (pa.A > 0 OrElse pb.A > 0) Then Return False
-                Next
-            Next
-            Return True
         End Function
 
         ''' <summary>

@@ -4,7 +4,7 @@ namespace calmeZo.Utilities.EqualityComparers
 {
     /// <summary>
     /// Bitmaps count as equal by their content: both null, or the same size with the same colour at
-    /// every pixel.
+    /// every pixel, any two fully transparent pixels being the same.
     /// </summary>
     public static class BitmapEqualityComparer
     {
@@ -16,7 +16,8 @@ namespace calmeZo.Utilities.EqualityComparers
             {
                 for (int j = 0; j < x.Height; j++)
                 {
-                    if (x.GetPixel(i, j).ToArgb() != y.GetPixel(i, j).ToArgb()) return false;
+                    Color px = x.GetPixel(i, j), py = y.GetPixel(i, j);
+                    if (px.ToArgb() != py.ToArgb() && (px.A > 0 || py.A > 0)) return false;
                 }
             }
             return true;
