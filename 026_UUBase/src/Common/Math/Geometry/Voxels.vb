@@ -96,6 +96,8 @@ Namespace Common.Math.Geometry
 
         ''' <summary>The nodes inside this grid and not inside the other.</summary>
         Public Function Minus(other As BooleanGrid) As BooleanGrid
+            ' No grid to take away (a project without such meshes) leaves this grid as it is.
+            If other Is Nothing Then Return New BooleanGrid(Me, CType(_bits.Clone(), BitArray)) With {.PotentialErrors = PotentialErrors}
             Return Combine(other, Function(a, b) a.And(CType(b.Clone(), BitArray).Not()))
         End Function
 
