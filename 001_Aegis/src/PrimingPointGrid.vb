@@ -205,15 +205,15 @@ Public Class PrimingPointGrid
 
 		' bind the settings buttons to the viewmodel
 		btn_units_metric.DataBindings.Clear()
-		btn_units_metric.DataBindings.Add(New Binding("Checked", viewmodel, "MetricUnitChecked", True, DataSourceUpdateMode.OnPropertyChanged))
+		btn_units_metric.DataBindings.Add(New Binding("Checked", viewmodel, "IsUnitsMetric", True, DataSourceUpdateMode.OnPropertyChanged))
 		btn_units_imperial.DataBindings.Clear()
-		btn_units_imperial.DataBindings.Add(New Binding("Checked", viewmodel, "ImperialUnitChecked", True, DataSourceUpdateMode.OnPropertyChanged))
+		btn_units_imperial.DataBindings.Add(New Binding("Checked", viewmodel, "IsUnitsImperial", True, DataSourceUpdateMode.OnPropertyChanged))
 		btn_units_project.DataBindings.Clear()
-		btn_units_project.DataBindings.Add(New Binding("Checked", viewmodel, "ProjectUnitChecked", True, DataSourceUpdateMode.OnPropertyChanged))
+		btn_units_project.DataBindings.Add(New Binding("Checked", viewmodel, "IsUnitsProject", True, DataSourceUpdateMode.OnPropertyChanged))
 		btn_units_columns.DataBindings.Clear()
-		btn_units_columns.DataBindings.Add(New Binding("Checked", viewmodel, "ColumnUnitChecked", True, DataSourceUpdateMode.OnPropertyChanged))
+		btn_units_columns.DataBindings.Add(New Binding("Checked", viewmodel, "IsUnitsColumnSpecific", True, DataSourceUpdateMode.OnPropertyChanged))
 		btn_trailing_zeros.DataBindings.Clear()
-		btn_trailing_zeros.DataBindings.Add(New Binding("Checked", viewmodel, "DisplayTrailingZeros", True, DataSourceUpdateMode.OnPropertyChanged))
+		btn_trailing_zeros.DataBindings.Add(New Binding("Checked", viewmodel, "ShowTrailingZeros", True, DataSourceUpdateMode.OnPropertyChanged))
 
 		' bind the grid to the viewmodel
 		grid_priming_points.DataBindings.Clear()

@@ -163,6 +163,17 @@ Public Class PrimingPointGridViewModel
         End Set
     End Property
 
+    ''' <summary>The digits the grid shows: those of its position column, its one decimal column (two without settings).</summary>
+    Public ReadOnly Property Digits As Integer
+        Get
+            Return If(Settings Is Nothing, 2, Settings.PrimingPointPositionColumnSettings.Digits)
+        End Get
+    End Property
+
+    ''' <summary>The read-only detonator and primer views stand on the toolbar; their Enabled follows the selection.</summary>
+    Public ReadOnly Property DetonatorDatabaseVisible As Boolean = True
+    Public ReadOnly Property PrimerDatabaseVisible As Boolean = True
+
     Public Const PI_IS_PROJECT_METRIC As String = "IsProjectMetric"
     Public ReadOnly Property IsProjectMetric() As Boolean
         Get

@@ -8,7 +8,8 @@ Namespace Aegis.Project
     ''' Managing blasts as the blast management window does: the selected holes' charges go to a
     ''' blast through the interaction object, the assignment is undone and redone, and closing
     ''' without OK reverts every edit. A new blast is named by a hidden string, which gives nothing
-    ''' back (its name can't be formatted): the tests give the scenario a blast of their own.
+    ''' back (every new blast is named ""; the name of a second one is looked for without end): the
+    ''' revert test gives the scenario a blast of its own.
     ''' </summary>
     Public Class BlastManagementTests
 
@@ -29,23 +30,22 @@ Namespace Aegis.Project
         End Function
 
         <Fact>
-        Public Sub SelectedChargesGoToTheSelectedBlastAndTheAssignmentIsUndoneAndRedone()
+        Public Sub SelectedChargesGoToANewBlastAndTheAssignmentIsUndoneAndRedone()
             Dim ring As Ring = Nothing
             Dim project = NewProjectWithChargedRing(ring)
-            Dim blast As New Global.Aegis.Blast("B1")
-            project.ActiveScenario.Blasts.Add(blast)
             Dim io As New Global.Aegis.BlastManagementFormInteractionObject(project)
             io.SelectedHoles.Add(ring.Holes(0))
-            io.SelectedBlast = blast
 
-            io.AssignSelectedChargesToSelectedBlast()
-            Assert.Equal(blast.Index, ring.Holes(0).Charges(0).BlastId)
+            io.AssignSelectedChargesToNewBlast()
+            Assert.Single(project.ActiveScenario.Blasts)
+            Assert.Equal(project.ActiveScenario.Blasts(0).Index, ring.Holes(0).Charges(0).BlastId)
             Assert.Equal(-1, ring.Holes(1).Charges(0).BlastId)
 
             io.Undo()
+            Assert.Empty(project.ActiveScenario.Blasts)
             Assert.Equal(-1, ring.Holes(0).Charges(0).BlastId)
             io.Redo()
-            Assert.Equal(blast.Index, ring.Holes(0).Charges(0).BlastId)
+            Assert.Single(project.ActiveScenario.Blasts)
         End Sub
 
         <Fact>

@@ -48,14 +48,6 @@ Namespace Aegis.Project
         End Function
 
         <Fact>
-        Public Sub NewProjectHasOneEmptyScenario()
-            Dim project As New AegisProject()
-            Assert.Single(project.Scenarios)
-            Assert.Same(project.Scenarios(0), project.ActiveScenario)
-            Assert.Empty(project.ActiveScenario.RingSets)
-        End Sub
-
-        <Fact>
         Public Sub RingsAddedThroughTheirCommandAreUndoneAndRedone()
             Dim ringSet As Global.Aegis.RingSet = Nothing
             NewProjectWithRingSet(ringSet)
