@@ -18,8 +18,6 @@ Partial Class Main
         ' The analyzer options' changes reach the window through Invoke, which needs its handle.
         CreateHandle()
         Me.GlobalSettings = globalSettings
-        ' The licence managers this window's licence checks go through ("Please setup the License Manager in the Main Form").
-        Licensing.Managers.AegisLicenseManager.Setup(globalSettings)
     End Sub
 
     'NOTE: The following procedure is required by the Windows Form Designer

@@ -514,9 +514,13 @@ Public Class RingRenderer2D
         Dim m As Matrix = _matrix
         Dim settings = RendererDisplaySettings
 
-        ' Grid lines under everything.
+        ' Grid lines under everything: where the X, Y and Z grid planes cross the ring's plane.
         If settings IsNot Nothing AndAlso settings.GridDisplaySettings IsNot Nothing AndAlso settings.GridDisplaySettings.ShowGridLines Then
-            ShowGridOverlay(g, settings.GridDisplaySettings)
+            _gridOverlayRenderer.GridSettings = settings.GridDisplaySettings
+            _gridOverlayRenderer.ViewingPlane = _plane
+            _gridOverlayRenderer.ViewQuad = _viewQuad
+            _gridOverlayRenderer.SetupGridlines(ScaleMultipler)
+            _gridOverlayRenderer.Draw(g, m, _transform, _bounds)
         End If
 
         If ShowSlotBackground OrElse SlotHot OrElse SlotSelected Then

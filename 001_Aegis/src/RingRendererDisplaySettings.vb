@@ -222,13 +222,14 @@ Public Class RingRendererDisplaySettings
 
 #Region "RingToeGlyph"
     ''' <summary>
-    ''' Unlike the lazily created groups above, this and the following render settings return
-    ''' Nothing until assigned, so readers must check for Nothing.
+    ''' Created on first read like the groups above (the coordinator loads into it); the render
+    ''' settings that follow return Nothing until assigned, so readers must check for Nothing.
     ''' </summary>
     Private _RING_GLYPH_DISPLAY_SETTINGS As Settings.NewProjectSettings.RingSetLevelDisplaySettings.RingView.ToeGlyphPositions.RingGlyphDisplaySettings
     Public Const PI_RING_GLYPH_DISPLAY_SETTINGS = "RingGlyphDisplaySettings"
     Public Property RingGlyphDisplaySettings As Settings.NewProjectSettings.RingSetLevelDisplaySettings.RingView.ToeGlyphPositions.RingGlyphDisplaySettings
         Get
+            If _RING_GLYPH_DISPLAY_SETTINGS Is Nothing Then _RING_GLYPH_DISPLAY_SETTINGS = New Settings.NewProjectSettings.RingSetLevelDisplaySettings.RingView.ToeGlyphPositions.RingGlyphDisplaySettings
             Return _RING_GLYPH_DISPLAY_SETTINGS
         End Get
         Set(value As Settings.NewProjectSettings.RingSetLevelDisplaySettings.RingView.ToeGlyphPositions.RingGlyphDisplaySettings)

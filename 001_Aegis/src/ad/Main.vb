@@ -149,6 +149,8 @@ Friend NotInheritable Class Main
 
         _log.Debug($"Load Main Program: Set Global Settings Obj {Thread.CurrentThread.CurrentUICulture.DisplayName}")
         Dim globalSettings As New Aegis.GlobalSettings()
+        ' The licence managers that the main form's licence checks go through, set up before the form.
+        Global.Aegis.Licensing.Managers.AegisLicenseManager.Setup(globalSettings)
 
         _log.Debug("Show Splash Screen and Pass Through GlobalSettings During Form Load")
         _log.Debug($"Set Explicit Culture on Form Instantiation: {Global.Aegis.My.Resources.UI_Strings.Culture.DisplayName}")

@@ -130,6 +130,8 @@ Namespace Aegis.Views
         Public Sub RingViewSettingChangedOnTheRingSetReachesTheView()
             Dim ringSet = NewRingSet()
             Dim settings As New Global.Aegis.GlobalSettings()
+            ' As the program makes a ring set active: in its scenario first (an active stope takes its scenario along).
+            settings.ActiveProject.ActiveScenario.RingSets.Add(ringSet)
             settings.InteractionObject.ActiveStope = ringSet
             Dim coordinator As New Global.Aegis.RingRendererDisplaySettingsCoordinator(settings)
             Dim updates As Integer = 0
@@ -137,12 +139,13 @@ Namespace Aegis.Views
             Dim view = RingView(ringSet.RingEntities(0))
             view.RendererDisplaySettings = coordinator.RendererDisplaySettings
 
-            ringSet.DisplaySettings.RingViewDisplaySettings.GridDisplaySettings.ShowGridLines = True
-            Assert.True(updates > 0)
-            Assert.True(view.RendererDisplaySettings.GridDisplaySettings.ShowGridLines)
-            Dim withGrid = Draw(view)
+            ' Grid lines are shown by default: switching them off is the change.
             ringSet.DisplaySettings.RingViewDisplaySettings.GridDisplaySettings.ShowGridLines = False
+            Assert.True(updates > 0)
+            Assert.False(view.RendererDisplaySettings.GridDisplaySettings.ShowGridLines)
             Dim withoutGrid = Draw(view)
+            ringSet.DisplaySettings.RingViewDisplaySettings.GridDisplaySettings.ShowGridLines = True
+            Dim withGrid = Draw(view)
             Assert.True(CountDifferentPixels(withGrid, withoutGrid) > 0)
         End Sub
 

@@ -24,6 +24,25 @@ Namespace Aegis.MainWindow
             Return settings
         End Function
 
+        ''' <summary>
+        ''' Shows the window as the start does (ad.Main.Main2): the database loaded and given to it first. A fault in its
+        ''' Load (which Mono hands to ThreadException, leaving the window without its views) fails the test.
+        ''' </summary>
+        Private Shared Sub ShowAsStarted(main As Global.Aegis.Main, settings As Global.Aegis.GlobalSettings)
+            main.FlatFileRepository = New Global.UUBase.Data.Core.Files.CompressedFlatFileRepositoryService(Global.Aegis.ProjectConstants.DefaultDatabasePath)
+            main.FlatFileRepository.Load()
+            settings.ActiveRepository = main.FlatFileRepository
+            Dim fault As Exception = Nothing
+            Dim onFault As Threading.ThreadExceptionEventHandler = Sub(sender, e) fault = If(fault, e.Exception)
+            AddHandler Application.ThreadException, onFault
+            Try
+                main.Show()
+            Finally
+                RemoveHandler Application.ThreadException, onFault
+            End Try
+            Assert.Null(fault)
+        End Sub
+
         Private Shared Function Box(settings As Global.Aegis.GlobalSettings, id As String) As Global.Aegis.AegisMesh
             Dim mesh As New Global.Aegis.AegisMesh(Mesh.CreateBox(New Point3(0, 0, 0), New Point3(10, 10, 5)), Color.Gray, id)
             settings.ActiveProject.CADMeshes.Add(mesh)
@@ -56,7 +75,7 @@ Namespace Aegis.MainWindow
         Public Sub AddScenarioCommandAddsTheActiveScenarioToTheScenarioCombo()
             Dim settings As New Global.Aegis.GlobalSettings()
             Using main As New Global.Aegis.Main(settings)
-                main.Show()
+                ShowAsStarted(main, settings)
                 Dim before = settings.ActiveProject.Scenarios.Count
                 DirectCast(RibbonItem(main, "addScenarioButton"), ButtonItem).RaiseClick()
                 Assert.Equal(before + 1, settings.ActiveProject.Scenarios.Count)
@@ -73,7 +92,7 @@ Namespace Aegis.MainWindow
         Public Sub PlannedHoleOverlayFollowsItsButtonAndItsKeys()
             Dim settings As New Global.Aegis.GlobalSettings()
             Using main As New Global.Aegis.Main(settings)
-                main.Show()
+                ShowAsStarted(main, settings)
                 Dim overlay = DirectCast(RibbonItem(main, "ShowPlannedHoleOverlayButton"), ButtonItem)
                 overlay.Checked = Not settings.Theme.PlannedHoleOverlaySettings.ShowHoleOverlay
                 overlay.RaiseClick()
