@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class OpenDrillRigDatabaseButton
     Inherits DevComponents.DotNetBar.ButtonX
 

@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class OpenExplosiveDatabaseButton
     ''' <summary>
     ''' Required method for Designer support - do not modify

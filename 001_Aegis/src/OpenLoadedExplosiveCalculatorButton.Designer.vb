@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class OpenLoadedExplosiveCalculatorButton
 
     Private Sub InitializeComponent()

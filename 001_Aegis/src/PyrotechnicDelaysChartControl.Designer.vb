@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class PyrotechnicDelaysChartControl
     ''' <summary>
     ''' Required designer variable.

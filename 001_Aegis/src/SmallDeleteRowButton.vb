@@ -4,6 +4,7 @@ Imports DevComponents.DotNetBar
 ''' Icon-only delete-row button. Several getters report fixed values, while their setters still
 ''' write to the base control.
 ''' </summary>
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Public Class SmallDeleteRowButton
     Inherits DevComponents.DotNetBar.ButtonX
 

@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class StrengthVariationGrid
 
     Private Sub InitializeComponent()

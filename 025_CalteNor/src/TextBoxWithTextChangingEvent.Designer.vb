@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class TextBoxWithTextChangingEvent
     Inherits DevComponents.DotNetBar.Controls.TextBoxX
 

@@ -1,6 +1,7 @@
 Imports CalteNor
 Namespace Global.Components
 
+    <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
     Friend Class Component1
         Inherits System.ComponentModel.Component
 

@@ -7,6 +7,7 @@ Imports calmeZo.UI.Controls
 Imports C = calmeZo.GlobalResources
 
 Namespace Controls.XtraGrid
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class WireframeConditionalStyleGrid
     Inherits System.Windows.Forms.UserControl
 

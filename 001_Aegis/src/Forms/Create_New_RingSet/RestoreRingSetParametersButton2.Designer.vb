@@ -1,4 +1,5 @@
 Namespace Forms.Create_New_RingSet
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class RestoreRingSetParametersButton2
 
     Inherits DevComponents.DotNetBar.ButtonItem

@@ -1,4 +1,5 @@
 Namespace Common.BindingComponents
+  <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
   Partial Class NumericComboBox
     Inherits System.Windows.Forms.ComboBox
 

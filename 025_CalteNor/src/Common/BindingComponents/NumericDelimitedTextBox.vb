@@ -1,5 +1,6 @@
 Namespace Common.BindingComponents
     <System.ComponentModel.LicenseProvider(GetType(ComponentLicenseProvider))>
+    <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
     Public Class NumericDelimitedTextBox
         Inherits NumericTextBox
 

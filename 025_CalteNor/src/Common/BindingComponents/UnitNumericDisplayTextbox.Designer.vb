@@ -1,5 +1,6 @@
 Imports UUBase.Common
 Namespace Common.BindingComponents
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class UnitNumericDisplayTextbox
   Inherits System.Windows.Forms.UserControl
 

@@ -1,4 +1,5 @@
 Namespace Common.Components
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class StringTextBox
     Inherits System.Windows.Forms.TextBox
 

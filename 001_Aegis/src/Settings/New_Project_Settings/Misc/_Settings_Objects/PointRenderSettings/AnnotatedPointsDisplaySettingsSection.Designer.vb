@@ -1,6 +1,7 @@
 Imports System.ComponentModel
 
 Namespace Settings.New_Project_Settings.Misc._Settings_Objects.PointRenderSettings
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class AnnotatedPointsDisplaySettingsSection
     Inherits AbstractTreeBasedOptionsSection
 

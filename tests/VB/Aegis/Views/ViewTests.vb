@@ -10,7 +10,8 @@ Namespace Aegis.Views
     ''' a charge holding one primer, drawn in the ring view, the plan view and the long section;
     ''' what is drawn where (the hit tests find each item where the view draws it, the ring is
     ''' fitted within the margins), what a setting hides, and a ring-view setting changed on the
-    ''' ring set reaching the view.
+    ''' ring set, or by the ring view's "Show Grid" item, reaching the view; the plan view following
+    ''' the ring made active elsewhere.
     ''' </summary>
     Public Class ViewTests
 
@@ -31,10 +32,10 @@ Namespace Aegis.Views
             Return ring
         End Function
 
-        ''' <summary>A ring set along y (reference line at x = 2, z = 1) holding rings at y = 0 and y = 3.</summary>
+        ''' <summary>A ring set along y (reference line at x = 2, z = 1), drilled by one rig, holding rings at y = 0 and y = 3.</summary>
         Private Shared Function NewRingSet() As AegisRingSet
             Dim line As New Global.Aegis.AegisPath(New List(Of Point3) From {New Point3(2, -5, 1), New Point3(2, 10, 1)}, Color.Red, "RL", String.Empty)
-            Dim ringSet As New AegisRingSet("Stope 1", AegisRingSet.SourceType.Generated, String.Empty, line)
+            Dim ringSet As New AegisRingSet("Stope 1", AegisRingSet.SourceType.Generated, String.Empty, line, New DrillRig("R", "Rig", 1.8, 20, 1.6))
             For Each y In {0.0, 3.0}
                 Dim re As New AegisRingEntity(ringSet, NewRing("R" & ringSet.RingEntities.Count + 1, y)) With {.ReferencePoint = New Point3(2, y, 1)}
                 ringSet.RingEntities.Add(re)
@@ -148,6 +149,52 @@ Namespace Aegis.Views
             Dim withGrid = Draw(view)
             Assert.True(CountDifferentPixels(withGrid, withoutGrid) > 0)
         End Sub
+
+        <Fact>
+        Public Sub RingViewShowGridItemSwitchesTheRingSetsGridAndTheViewFollows()
+            Dim ringSet = NewRingSet()
+            Dim settings As New Global.Aegis.GlobalSettings()
+            settings.ActiveProject.ActiveScenario.RingSets.Add(ringSet)
+            settings.InteractionObject.ActiveStope = ringSet
+            Using view As New Global.Aegis.HoleLayoutControl(settings, Nothing, Nothing)
+                Assert.NotNull(view.Renderer)
+                Dim showGrid = view.Controls.OfType(Of DevComponents.DotNetBar.Bar)().SelectMany(Function(b) AllItems(b.Items)).OfType(Of DevComponents.DotNetBar.ButtonItem)().Single(Function(i) i.Text = "Show Grid")
+                Dim grid = ringSet.DisplaySettings.RingViewDisplaySettings
+
+                showGrid.RaiseClick()
+                Assert.Equal(Global.Aegis.SettingsEnumerations.GridType.Grid, grid.GridOverlayToDisplay)
+                Assert.True(grid.GridDisplaySettings.ShowGridLines)
+                Assert.Equal(Global.Aegis.SettingsEnumerations.GridType.Grid, view.Renderer.RendererDisplaySettings.GridOverlayToDisplay)
+
+                showGrid.RaiseClick()
+                Assert.Equal(Global.Aegis.SettingsEnumerations.GridType.None, grid.GridOverlayToDisplay)
+                Assert.False(grid.GridDisplaySettings.ShowGridLines)
+                Assert.False(view.Renderer.RendererDisplaySettings.GridDisplaySettings.ShowGridLines)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub PlanViewMarksTheRingMadeActiveElsewhere()
+            Dim ringSet = NewRingSet()
+            Dim settings As New Global.Aegis.GlobalSettings()
+            settings.ActiveProject.ActiveScenario.RingSets.Add(ringSet)
+            settings.InteractionObject.ActiveStope = ringSet
+            Using view As New Global.Aegis.StopeLayoutControl(settings, Nothing, Nothing, Global.Aegis.StopeLayoutControl.ViewType.PlanView) With {.Size = New Size(Size, Size)}
+                Assert.NotNull(view.Renderer)
+                Assert.Same(ringSet.RingEntities(0), view.Renderer.SelectedRing)
+                settings.InteractionObject.ActiveRingEntity = ringSet.RingEntities(1)
+                Assert.Same(ringSet.RingEntities(1), view.Renderer.SelectedRing)
+            End Using
+        End Sub
+
+        Private Shared Iterator Function AllItems(items As IEnumerable) As IEnumerable(Of DevComponents.DotNetBar.BaseItem)
+            For Each item As DevComponents.DotNetBar.BaseItem In items
+                Yield item
+                For Each subItem In AllItems(item.SubItems)
+                    Yield subItem
+                Next
+            Next
+        End Function
 
         Private Shared Function CountDifferentPixels(a As Bitmap, b As Bitmap) As Integer
             Dim n As Integer = 0

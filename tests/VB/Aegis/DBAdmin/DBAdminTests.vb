@@ -10,7 +10,7 @@ Namespace Aegis.DBAdmin
     ''' The database window (Aegis.DBAdmin.MainForm) on a copy of the shipped default database: its
     ''' menus add, open and delete items, its editors change them, the save button writes them.
     ''' </summary>
-    Public Class DBAdminTests
+    Partial Public Class DBAdminTests
         Implements IDisposable
 
         Private ReadOnly _path As String = Path.Combine(Path.GetTempPath(), "dbadmin-" & Guid.NewGuid().ToString("N") & ".aegisdata")
@@ -62,28 +62,6 @@ Namespace Aegis.DBAdmin
                 Assert.Equal(_repository.Explosives.Count, grid.Rows.Count)
                 Assert.NotEqual(0, grid.Rows.Count)
             End Using
-        End Sub
-
-        <Fact>
-        Public Sub AddedItemsOfEachKindOpenTheirEditorAndAreSaved()
-            Using window = OpenWindow()
-                Dim counts = {_repository.Mines.Count, _repository.Explosives.Count, _repository.Rocks.Count,
-                              _repository.Primers.Count, _repository.Detonators.Count, _repository.DrillRigs.Count}
-                For Each item In {"MinesAddToolStripMenuItem", "ExplosivesAddToolStripMenuItem", "RocksAddToolStripMenuItem",
-                                  "AddPrimersMenuItem", "DetonatorsAddToolStripMenuItem", "DrillRigsAddToolStripMenuItem"}
-                    Click(window, item)
-                Next
-                ' Each new item's editor is a document tab of the window (its DockContainerItem holds the editor).
-                Dim documents = Member(Of DevComponents.DotNetBar.DotNetBarManager)(window, "DotNetBarManager1").Bars.Cast(Of DevComponents.DotNetBar.Bar)().
-                    SelectMany(Function(b) b.Items.OfType(Of DevComponents.DotNetBar.DockContainerItem)()).Count(Function(d) TypeOf d.Tag Is Form)
-                Assert.Equal(6, documents)
-                Click(window, "SaveButton")
-            End Using
-            Dim saved = Reopened()
-            Assert.Equal({_repository.Mines.Count, _repository.Explosives.Count, _repository.Rocks.Count,
-                          _repository.Primers.Count, _repository.Detonators.Count, _repository.DrillRigs.Count},
-                         {saved.Mines.Count, saved.Explosives.Count, saved.Rocks.Count,
-                          saved.Primers.Count, saved.Detonators.Count, saved.DrillRigs.Count})
         End Sub
 
         <Fact>

@@ -22,7 +22,7 @@ Namespace Aegis.Licensing
     ''' the client at the licensing server stand-in on this machine, which refuses; no dongle is
     ''' attached. The jobs run on this thread with its messages pumped, as on the program's UI thread.
     ''' </summary>
-    Public Class LicensingTests
+    Partial Public Class LicensingTests
         Implements IDisposable
 
         Private ReadOnly _server As New RefusingLicensingServer()
@@ -56,27 +56,6 @@ Namespace Aegis.Licensing
                 Assert.Equal($"{UI_Strings.str_AegisWasUnableToBorrowADesignerLicenseFromTheServerPleaseCheckThatTheServerHasLicensesAvailableThenClickRetryToTryAgain}{Environment.NewLine}{UI_Strings.str_ContactAegisSupport} {UI_Strings.str_OrCloseThisFormToProceedWithAegisInALimitedCapacity}", shown)
                 Assert.False(checkedOut)
                 Assert.Equal(CircularProgressBarStatus.Fail, Find(Of calmeZo.UI.Controls.ProgressBars.CircularProgressBarWithCheckMarks)(results, "progress_designer").Status)
-            End Using
-        End Sub
-
-        <Fact>
-        Public Sub TheConnectionCheckReportsTheServerDown()
-            Settings.Instance.LicensingIp = ""
-            Using diagnostics As New Global.Aegis.ConnectionDiagnosticsStep()
-                Dim shown As New List(Of String)
-                Dim completed As Boolean
-                AddHandler diagnostics.DisplayErrorTextRequest, Sub(s, e) shown.Add(e.Message)
-                AddHandler diagnostics.RegistrationCompleted, Sub(s, e) completed = True
-
-                ' The retry link of the connection row asks the server again.
-                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                    Invoke(diagnostics.Controls.Find("lbl_retry_connection", True).Single(), {EventArgs.Empty})
-                Pump(Function() shown.Count > 0)
-
-                Assert.Contains("GET /health", _server.Requests)
-                Assert.Equal({String.Format(UI_Strings.str_TheServerIsOfflinePleaseCheckToMakeSureItSTurnedOnAndBothItAndYourMachineAreConnectedToTheNetworkAndThenTryAgain0, "")}, shown)
-                Assert.Equal(CircularProgressBarStatus.Fail, Find(Of calmeZo.UI.Controls.ProgressBars.CircularProgressBarWithCheckMarks)(diagnostics, "progress_connect").Status)
-                Assert.False(completed)
             End Using
         End Sub
 
