@@ -49,19 +49,10 @@ Namespace Aegis.MainWindow
             Return mesh
         End Function
 
-        Private Shared Function Find(items As IEnumerable, name As String) As BaseItem
-            For Each item As BaseItem In items
-                If item.Name = name Then Return item
-                Dim inner = Find(item.SubItems, name)
-                If inner IsNot Nothing Then Return inner
-            Next
-            Return Nothing
-        End Function
-
         Private Shared Function RibbonItem(main As Global.Aegis.Main, name As String) As BaseItem
             Dim ribbon = DirectCast(main.Controls.Find("Ribbon1", False).Single(), RibbonControl)
             For Each ribbonTab In ribbon.Items.OfType(Of RibbonTabItem)()
-                Dim found = Find(ribbonTab.Panel.Controls.OfType(Of RibbonBar)().SelectMany(Function(b) b.Items.Cast(Of BaseItem)()), name)
+                Dim found = MainWindowTests.Find(ribbonTab.Panel.Controls.OfType(Of RibbonBar)().SelectMany(Function(b) b.Items.Cast(Of BaseItem)()), name)
                 If found IsNot Nothing Then Return found
             Next
             Return Nothing

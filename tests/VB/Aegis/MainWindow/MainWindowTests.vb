@@ -15,7 +15,7 @@ Namespace Aegis.MainWindow
         End Function
 
         ''' <summary>An item among the items given, their containers and their drop-downs.</summary>
-        Private Shared Function Find(items As IEnumerable, name As String) As BaseItem
+        Friend Shared Function Find(items As IEnumerable, name As String) As BaseItem
             For Each item As BaseItem In items
                 If item.Name = name Then Return item
                 Dim inner = Find(item.SubItems, name)
