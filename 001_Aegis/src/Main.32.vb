@@ -65,4 +65,9 @@ Partial Public Class Main
 
     End Sub
 
+    ''' <summary>Gathers the licensing logs for support, as the licensing wizard's contact links do.</summary>
+    Private Async Sub btn_contact_licensing_support_Click(sender As Object, e As EventArgs) Handles btn_contact_licensing_support.Click
+        Await AegisLicenseManager.ClientServerLicenseManager.ContactSupport()
+    End Sub
+
 End Class
