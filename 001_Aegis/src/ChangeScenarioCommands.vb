@@ -435,18 +435,21 @@ End Class
 ''' <summary>
 ''' A copy of a ring's contents (plane, pivots, holes with their charges and priming points, and
 ''' slot) taken when the ring is backed up. Restore puts a copy of them back into the same ring,
-''' so the backup can be restored again; the holes go back as the same objects (with their lines,
-''' load and charges as they were), so a command that holds a hole can run again after its undo.
+''' so the backup can be restored again; the holes and their charges go back as the same objects
+''' (with their lines, load, sections, explosives and priming points as they were), so a command
+''' that holds a hole or a charge can run again after its undo.
 ''' </summary>
 Public Class RingBackup
 
     Private ReadOnly _copy As Ring
     Private ReadOnly _holes As List(Of Hole)
+    Private ReadOnly _charges As List(Of List(Of Charge))
 
     Public Sub New(ring As Ring)
         Me.Ring = ring
         If ring IsNot Nothing Then _copy = ring.Clone()
         If ring IsNot Nothing Then _holes = ring.Holes.ToList()
+        If ring IsNot Nothing Then _charges = ring.Holes.Select(Function(h) h.Charges.ToList()).ToList()
     End Sub
 
     Public ReadOnly Property Ring As Ring
@@ -469,8 +472,23 @@ Public Class RingBackup
             h.Surveyed = holes(i).Surveyed
             h.Load = holes(i).Load
             h.Charges.Clear()
-            For Each c In holes(i).Charges
-                h.Charges.Add(c.Clone(h))
+            For j As Integer = 0 To holes(i).Charges.Count - 1
+                Dim c = holes(i).Charges(j)
+                With _charges(i)(j)
+                    .chargePolyline = c.chargePolyline
+                    .Explosive = c.Explosive
+                    .Radius = c.Radius
+                    .BlastId = c.BlastId
+                    .Sequence = c.Sequence
+                    .RelativeSequence = c.RelativeSequence
+                    .Label = c.Label
+                    .ChargeTypeID = c.ChargeTypeID
+                    .primingPoints.Clear()
+                    For Each p In c.primingPoints
+                        .primingPoints.Add(p.Clone(_charges(i)(j)))
+                    Next
+                End With
+                h.Charges.Add(_charges(i)(j))
             Next
             Ring.Holes.Add(h)
         Next

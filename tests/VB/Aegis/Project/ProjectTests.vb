@@ -84,7 +84,7 @@ Namespace Aegis.Project
         End Sub
 
         <Fact>
-        Public Sub ChargeToeMovedIsUndoneAndAToePastTheHoleIsRefused()
+        Public Sub ChargeToeMovedIsUndoneAndRedoneAndAToePastTheHoleIsRefused()
             Dim ringSet As Global.Aegis.RingSet = Nothing
             NewProjectWithRingSet(ringSet)
             Dim re = ringSet.RingEntities(0)
@@ -98,12 +98,14 @@ Namespace Aegis.Project
             Assert.Equal(9.0, re.Ring.Holes(0).Charges(0).To, 6)
             move.Undo()
             Assert.Equal(8.0, re.Ring.Holes(0).Charges(0).To, 6)
+            move.Redo()
+            Assert.Equal(9.0, re.Ring.Holes(0).Charges(0).To, 6)
 
             Dim tooFar As New Global.Aegis.Commands.Charges.UpdateChargeToeCommand({re.Ring.Holes(0).Charges(0)}.ToList(), re, hole.length + 1)
             Assert.False(tooFar.CanExecute())
             Assert.Equal(ErrorCodes.NewToeBigerThanLength, tooFar.GetErrorCode())
             Assert.Throws(Of InvalidOperationException)(Sub() tooFar.Execute())
-            Assert.Equal(8.0, re.Ring.Holes(0).Charges(0).To, 6)
+            Assert.Equal(9.0, re.Ring.Holes(0).Charges(0).To, 6)
         End Sub
 
         <Fact>
