@@ -224,12 +224,15 @@ Public Class DockingManager
         If Not mdiClientController.MdiClient Is Nothing Then
             hasMdi = True
         End If
-        child.MdiParent = ParentForm
         If hasMdi Then
+            ' The child is to live in the panel, not in the MDI client: it is made a non-top-level
+            ' child (Mono refuses to move an MDI child into a panel; .NET drops its MDI parent).
+            child.TopLevel = False
             child.Dock = DockStyle.Fill
             child.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
             child.WindowState = System.Windows.Forms.FormWindowState.Maximized
-            child.Show()
+        Else
+            child.MdiParent = ParentForm
         End If
         ' The item name is the prefix plus child.Name, so a child named "Orders" gives
         ' "m_dockContainerItemOrders". Two children with the same Name give items with the same
@@ -238,9 +241,7 @@ Public Class DockingManager
         Dim dockContainer As PanelDockContainer = New PanelDockContainer()
         dockContainer.AutoScroll = True
         If hasMdi Then
-            ' The first control of the MDI client is taken to be the child just shown, and it is
-            ' moved into the panel.
-            dockContainer.Controls.Add(mdiClientController.MdiClient.Controls(0))
+            dockContainer.Controls.Add(child)
         End If
         item.Control = dockContainer
         item.CanClose = eDockContainerClose.Yes
@@ -270,6 +271,9 @@ Public Class DockingManager
             bar = newBar
         End If
         If hasMdi Then
+            ' Shown once its bar is docked and the panel has a size: under Mono a shown child form
+            ' whose window grows from no size sets its bounds again without end.
+            child.Show()
             MdiChildActivated()
             item.Selected = True
             item.Focus()

@@ -7,8 +7,8 @@ Imports UUBase.Data.Core.Files
 
 Namespace Aegis.DBAdmin
 
-    ' Waits (named .pending.vb) while the database window can't open an editor under Mono: its docking manager moves
-    ' the editor, an MDI child, out of the MDI client into a tab panel, which Mono refuses (.NET drops the MDI parent).
+    ' Waits (named .pending.vb): the explosive editor's VOD grid makes its rows and columns only on Load, after its
+    ' designer has set them, and the drill-rig editor's rotation-limit box reads the rig before it is set.
     Partial Public Class DBAdminTests
 
         <Fact>
