@@ -33,7 +33,13 @@ Public Class VODParametersGrid
     Private m_ShowCriticalAndIdealRows As Boolean
     Private m_VODParams As VODParameters
 
-    Private Sub VODParametersGrid_Setup() Handles Me.Load
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+        VODParametersGrid_Setup()
+    End Sub
+
+    Private Sub VODParametersGrid_Setup()
         Col_Parameter = New GridColumn(My.Resources.UI_Strings.str_Parameter) With {
             .AutoSizeMode = ColumnAutoSizeMode.Fill,
             .ReadOnly = True,
@@ -82,7 +88,7 @@ Public Class VODParametersGrid
             Col_CurveValue.CellStyles.Default.Font = New System.Drawing.Font(Me.Font, System.Drawing.FontStyle.Bold)
         End If
         Col_BestFitValue.CellStyles.Default.Alignment = Alignment.MiddleCenter
-        ' Removing before adding keeps a single subscription if Load runs again.
+        ' Removing before adding keeps a single subscription if the setup runs again.
         RemoveHandler SuperGridControl1.DataBindingComplete, AddressOf PrimaryGrid_DataBindingComplete
         AddHandler SuperGridControl1.DataBindingComplete, AddressOf PrimaryGrid_DataBindingComplete
         ' The columns must be in place before InitGrid sets DataSource, because
@@ -360,7 +366,7 @@ Public Class VODParametersGrid
     End Sub
 
     Public Sub UpdateGrid()
-        ' Before the first Load, this only builds and binds the rows. The values from
+        ' Before the setup, this only builds and binds the rows. The values from
         ' VODParameters and BestFitParameters are loaded only on later calls.
         If Not m_Initialized Then
             InitGrid()

@@ -106,11 +106,11 @@ Partial Public Class CheckedGroupBox2
 
     ''' <summary>
     ''' The title check box sits at the top left over the border; it enables the group's other
-    ''' controls while checked.
+    ''' controls while checked. It starts checked, the default its Checked property names.
     ''' </summary>
     Public Sub New()
         InitializeComponent()
-        CheckBox = New CheckBox() With {.AutoSize = True, .Location = New Point(8, 0)}
+        CheckBox = New CheckBox() With {.AutoSize = True, .Location = New Point(8, 0), .Checked = True}
         Controls.Add(CheckBox)
         AddHandler CheckBox.CheckedChanged, AddressOf CheckBox_CheckedChanged
         AddHandler Load, Sub(sender, e) cgb_Load()
