@@ -20,6 +20,8 @@ Namespace Attenuation
 
             'This call is required by the Component Designer.
             InitializeComponent()
+            ' The mode setters show and hide the columns that this builds.
+            InitializeColumns()
 
         End Sub
 

@@ -34,6 +34,18 @@ Namespace Aegis.Analysis
             Assert.Equal(1.6, controller.BValue, 6)
         End Sub
 
+        <Fact>
+        Public Sub TheGridShowsTheSensorColumnOfItsDataEntry()
+            Using grid As New AttenuationGrid()
+                grid.IsPPVDataEntry = False
+                Assert.True(grid._sensor_pressure_column.Visible)
+                Assert.False(grid._sensor_ppv_column.Visible)
+                grid.IsPPVDataEntry = True
+                Assert.True(grid._sensor_ppv_column.Visible)
+                Assert.Contains(grid._sensor_ppv_column, grid.PrimaryGrid.Columns.Cast(Of Object)())
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
