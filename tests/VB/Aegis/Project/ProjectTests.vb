@@ -33,6 +33,18 @@ Namespace Aegis.Project
         End Function
 
         ''' <summary>A project whose active scenario holds one ring set of two rings, loaded with ANFO.</summary>
+        ''' <summary>A new project's first ring, whose first hole holds one charge from 2 m to 8 m.</summary>
+        Private Shared Function NewRingWithOneCharge(ByRef charge As Charge) As Global.Aegis.RingEntity
+            Dim ringSet As Global.Aegis.RingSet = Nothing
+            NewProjectWithRingSet(ringSet)
+            Dim re = ringSet.RingEntities(0)
+            Dim hole = re.Ring.Holes(0)
+            hole.Charges.Clear()
+            hole.Charges.Add(New Charge(hole.Polyline.CloneSection(2.0, 8.0), Explosive, 0.04))
+            charge = hole.Charges(0)
+            Return re
+        End Function
+
         Private Shared Function NewProjectWithRingSet(ByRef ringSet As Global.Aegis.RingSet) As AegisProject
             Dim project As New AegisProject()
             ringSet = New Global.Aegis.RingSet("Stope 1", Global.Aegis.RingSet.SourceType.Generated, referenceLine:=New Global.Aegis.AegisPath({New Point3(0, -1, 0), New Point3(0, 10, 0)}, Color.Black, "Drive", ""))
@@ -85,13 +97,8 @@ Namespace Aegis.Project
 
         <Fact>
         Public Sub ChargeToeMovedIsUndoneAndRedoneAndAToePastTheHoleIsRefused()
-            Dim ringSet As Global.Aegis.RingSet = Nothing
-            NewProjectWithRingSet(ringSet)
-            Dim re = ringSet.RingEntities(0)
-            Dim hole = re.Ring.Holes(0)
-            hole.Charges.Clear()
-            hole.Charges.Add(New Charge(hole.Polyline.CloneSection(2.0, 8.0), Explosive, 0.04))
-            Dim charge = hole.Charges(0)
+            Dim charge As Charge = Nothing
+            Dim re = NewRingWithOneCharge(charge)
 
             Dim move As New Global.Aegis.Commands.Charges.UpdateChargeToeCommand({charge}.ToList(), re, 9.0)
             move.Execute()
@@ -101,7 +108,7 @@ Namespace Aegis.Project
             move.Redo()
             Assert.Equal(9.0, re.Ring.Holes(0).Charges(0).To, 6)
 
-            Dim tooFar As New Global.Aegis.Commands.Charges.UpdateChargeToeCommand({re.Ring.Holes(0).Charges(0)}.ToList(), re, hole.length + 1)
+            Dim tooFar As New Global.Aegis.Commands.Charges.UpdateChargeToeCommand({re.Ring.Holes(0).Charges(0)}.ToList(), re, re.Ring.Holes(0).length + 1)
             Assert.False(tooFar.CanExecute())
             Assert.Equal(ErrorCodes.NewToeBigerThanLength, tooFar.GetErrorCode())
             Assert.Throws(Of InvalidOperationException)(Sub() tooFar.Execute())
@@ -128,13 +135,8 @@ Namespace Aegis.Project
 
         <Fact>
         Public Sub PrimerMovedInItsChargeIsUndone()
-            Dim ringSet As Global.Aegis.RingSet = Nothing
-            NewProjectWithRingSet(ringSet)
-            Dim re = ringSet.RingEntities(0)
-            Dim hole = re.Ring.Holes(0)
-            hole.Charges.Clear()
-            hole.Charges.Add(New Charge(hole.Polyline.CloneSection(2.0, 8.0), Explosive, 0.04))
-            Dim charge = hole.Charges(0)
+            Dim charge As Charge = Nothing
+            Dim re = NewRingWithOneCharge(charge)
             charge.primingPoints.Add(New PrimingPoint(0.5, charge, Nothing, Nothing, 1, 1))
 
             Dim move As New Global.Aegis.Commands.PrimingPoints.UpdatePrimingPointPositionCommand(charge.primingPoints.ToList(), re, 3.0)
