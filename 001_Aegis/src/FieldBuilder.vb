@@ -1,4 +1,3 @@
-Imports System.Runtime.CompilerServices
 Imports System.Threading
 Imports System.Threading.Tasks
 Imports UUBase.Common.Core
@@ -139,22 +138,3 @@ Public MustInherit Class FieldBuilder
     End Function
 
 End Class
-
-''' <summary>The blast's charges as the field builders take them.</summary>
-Public Module FieldBuilderBlastExtensions
-
-    ''' <summary>
-    ''' Copies of the blast's charges moved into the blast's own frame (Transform), the frame of
-    ''' TransformedChargePolylines; explosive, radius and priming points as the charges have them.
-    ''' </summary>
-    <Extension>
-    Public Function TransformedCharges(blast As UUBase.Common.Core.Blast) As List(Of Charge)
-        Dim m As Double(,) = blast.Transform
-        Return blast.Charges.Select(Function(c)
-                                        Dim copy As Charge = c.Clone()
-                                        copy.chargePolyline = New Polyline(c.chargePolyline.Points.Select(Function(p) p.transform(m)))
-                                        Return copy
-                                    End Function).ToList()
-    End Function
-
-End Module

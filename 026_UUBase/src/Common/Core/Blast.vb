@@ -261,6 +261,21 @@ Namespace Common.Core
             End Get
         End Property
 
+        ''' <summary>
+        ''' Copies of the charges moved into the blast's own frame, each on its polyline of
+        ''' TransformedChargePolylines; explosive, radius and priming points as the charges have them.
+        ''' </summary>
+        Public ReadOnly Property TransformedCharges As List(Of Charge)
+            Get
+                Dim polylines = TransformedChargePolylines
+                Return Charges.Select(Function(c, i)
+                                          Dim copy = c.Clone()
+                                          copy.chargePolyline = polylines(i)
+                                          Return copy
+                                      End Function).ToList()
+            End Get
+        End Property
+
         ''' <summary>Writes the blast's own values; returns nothing, the reader gets the version back.</summary>
         Protected Sub WriteToStream(outputStream As Stream, saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
             Dim writer As New BinaryWriter(outputStream)
