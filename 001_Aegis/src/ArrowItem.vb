@@ -477,7 +477,7 @@ Public Class ArrowItem
         End Set
     End Property
 
-    Private _CURRENT_VERSION As Integer
+    Private _CURRENT_VERSION As Integer = 3
 
 #End Region
 

@@ -66,6 +66,9 @@ Public Class BlastDilutionForm
     Public Sub New(globalSettings As GlobalSettings, blast As Blast)
         MyBase.New(globalSettings)
         InitializeComponent()
+        ' The designer declares the viewport without creating it: it fills the view panel.
+        CadViewport = New UU_CAD.CADViewportControl() With {.Dock = DockStyle.Fill}
+        panelEx3.Controls.Add(CadViewport)
         _blast = blast
         m_ore_volume_broken = blast.OreVolumeBroken
         m_host_rock_volume_broken = blast.HostRockVolumeBroken

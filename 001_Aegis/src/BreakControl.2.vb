@@ -316,4 +316,28 @@ Partial Public Class BreakControl
 
     End Sub
 
+    ''' <summary>The VOD pattern calculator on a copy of the selected explosive, at the charge diameter (as the break step's button).</summary>
+    Private Sub btn_open_explosive_calculator_Click(sender As Object, e As EventArgs) Handles btn_open_explosive_calculator.Click
+        Dim explosive = Controller.GetDatabaseExplosive()
+        If explosive Is Nothing Then Return
+        Using f = New VODPatternCalculatorForm(_global, explosive.Clone, Controller.ChargeDiameter)
+            f.StartPosition = FormStartPosition.CenterParent
+            f.ShowDialog(Me)
+        End Using
+    End Sub
+
+    ''' <summary>The current rock's read-only view; with no rock the click does nothing.</summary>
+    Private Sub btn_open_rock_Click(sender As Object, e As EventArgs) Handles btn_open_rock.Click
+        Dim current_rock = Controller.GetCurrentRock
+        If current_rock Is Nothing Then Exit Sub
+        Using f = New DBAdmin.Ore.OreReadonlyView(_global, current_rock)
+            f.StartPosition = FormStartPosition.CenterParent
+            f.ShowDialog(Me)
+        End Using
+    End Sub
+
+    Private Sub btn_help_Click(sender As Object, e As EventArgs) Handles btn_help.Click
+        AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_STEP_2___RADIAL_BREAK)
+    End Sub
+
 End Class

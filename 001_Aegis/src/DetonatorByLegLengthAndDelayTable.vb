@@ -16,9 +16,15 @@ Public Class DetonatorByLegLengthAndDelayTable
         ReadFromStream(inputStream)
     End Sub
 
+    ''' <summary>The table of a context (IReportItem.ItemContext as a number), as the report editor's menus insert it.</summary>
+    Public Sub New(context As Integer)
+        Me.New()
+        _context = CType(context, IReportItem.ItemContext)
+    End Sub
+
     ' ReSharper disable once ConvertToConstant.Local
     Private _context As IReportItem.ItemContext
-    Private _CURRENT_VERSION As Integer
+    Private _CURRENT_VERSION As Integer = 4
 
     ''' <summary>
     ''' When the unit postfix of a Delay or DelayNumber column changes, its rounding goes back to 1.

@@ -27,7 +27,7 @@ Public Class DetonatorLegLengthTable
     ''' </summary>
     ''' <remarks></remarks>
     Private _context As IReportItem.ItemContext
-    Private _CURRENT_VERSION As Integer
+    Private _CURRENT_VERSION As Integer = 3
     ''' <summary>
     ''' Columns used in this table
     ''' </summary>

@@ -19,12 +19,18 @@ Public Class DetonatorByDelayTable
         ReadFromStream(inputStream)
     End Sub
 
+    ''' <summary>The table of a context (IReportItem.ItemContext as a number), as the report editor's menus insert it.</summary>
+    Public Sub New(context As Integer)
+        Me.New()
+        _context = CType(context, IReportItem.ItemContext)
+    End Sub
+
 #Region "Private Variables"
     ''' <summary>
     ''' Selects the source of the counts. It is saved as an Int32 after the version number.
     ''' </summary>
     Private _context As IReportItem.ItemContext
-    Private _CURRENT_VERSION As Integer
+    Private _CURRENT_VERSION As Integer = 2
 #End Region
 
 #Region "Constructors"

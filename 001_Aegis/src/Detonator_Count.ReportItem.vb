@@ -19,13 +19,19 @@ Public Class DetonatorCountTable
         ReadFromStream(inputStream)
     End Sub
 
+    ''' <summary>The table of a context (IReportItem.ItemContext as a number), as the report editor's menus insert it.</summary>
+    Public Sub New(context As Integer)
+        Me.New()
+        _context = CType(context, IReportItem.ItemContext)
+    End Sub
+
 #Region "Private Variables"
     ''' <summary>
     ''' Selects which of the blast, ring set, ring, scenario or project supplies the counts. It is
     ''' saved as an Int32 after the version number.
     ''' </summary>
     Private _context As IReportItem.ItemContext
-    Private _CURRENT_VERSION As Integer
+    Private _CURRENT_VERSION As Integer = 2
 
     ''' <summary>
     ''' Gets the columns collection.

@@ -325,7 +325,7 @@ Partial Public Class DoubleLogChartControl
         setMarker()
     End Sub
 
-    Private Sub plotClick(sender As System.Object, e As System.EventArgs)
+    Private Sub plotClick(sender As System.Object, e As System.EventArgs) Handles Chart1.MouseClick
         ' No marker can be set until a line-set tip has stored a point.
         If _lastPoint Is Nothing Then
             Return

@@ -160,6 +160,12 @@ Partial Public Class ExplosiveComboBox
 
 #Region "Constructors"
 
+    ''' <summary>The picker with only its empty row until Initialize fills it.</summary>
+    Public Sub New()
+        InitializeComponent()
+        emptySelect = New ExplosiveListItemObject(String.Empty)
+        explosiveList = New BindingList(Of ExplosiveListItemObject)
+    End Sub
 
 #End Region
 
@@ -221,7 +227,6 @@ Partial Public Class ExplosiveComboBox
         ' This should be way faster than recreating the bindinglist again since this should just be
         ' a data binding and a loop over the items in the list.
         For Each exp As ExplosiveListItemObject In explosiveList
-            ' The empty-choice entry can be Nothing, so it is skipped.
             If exp Is Nothing Then Continue For
             exp.DisplayBaseUnits = DisplayBaseUnits
         Next

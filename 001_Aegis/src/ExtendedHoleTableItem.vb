@@ -253,7 +253,7 @@ Partial Public Class ExtendedHoleTableItem
     End Function
 
 
-    Private _CURRENT_VERSION As Integer
+    Private _CURRENT_VERSION As Integer = 2
 
     Public Overrides Sub ReadFromStream(inputStream As System.IO.Stream)
 

@@ -22,7 +22,7 @@ Public Class ImageReportItem
     ReadFromStream(inputStream)
   End Sub
 
-  Private _CURRENT_VERSION As Integer
+  Private _CURRENT_VERSION As Integer = 2
   Public Const IMAGE_PROPERTY_IDENTIFIER As String = "Image"
   Protected _image As Image
   Public Const IMAGE_INDEX_PROPERTY_IDENTIFIER As String = "ImageIndex"

@@ -28,7 +28,7 @@ Public Class LineReportItem
     Protected _points As Collections.ObjectModel.ObservableCollection(Of PointF)
     Public Const PROPERTY_SETTINGS_LIST_PROPERTY_IDENTIFIER As String = "PropertySettingsList"
     Protected _propertySettingsList As List(Of PropertySettings)
-    Private _currentVersion As Integer
+    Private _currentVersion As Integer = 3
 #End Region
 
     ''' <summary>A black line of width 1 with no points yet and no arrows, and the properties the editor shows.</summary>

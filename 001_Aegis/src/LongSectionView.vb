@@ -394,7 +394,7 @@ Public Class LongSectionView
         End Set
     End Property
 
-    Private _CURRENT_VERSION As Integer
+    Private _CURRENT_VERSION As Integer = 11
 
     <System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)>
     Protected Overrides Sub buildPropertySettingsList()

@@ -41,4 +41,15 @@ Partial Public Class NewDebugForm
         End If
     End Sub
 
+    ''' <summary>Pull: the form docked in the preview panel opens as its own window again (quf); the debug window stays.</summary>
+    Private Sub btn_pull_form_no_close_Click(sender As Object, e As EventArgs) Handles btn_pull_form_no_close.Click
+        quf()
+    End Sub
+
+    ''' <summary>Pull and close: the docked form opens as its own window again and the debug window closes.</summary>
+    Private Sub btn_pull_n_close_Click(sender As Object, e As EventArgs) Handles btn_pull_n_close.Click
+        quf()
+        Close()
+    End Sub
+
 End Class

@@ -192,7 +192,7 @@ Partial Public Class ReportEditor
         report_editor.InsertionType = GetType(Aegis.ProjectTableItem)
     End Sub
 
-    Private Sub ProjectTableSegment4_Click(sender As Object, e As EventArgs)
+    Private Sub ProjectTableSegment4_Click(sender As Object, e As EventArgs) Handles MenuItem26.Click
         report_editor.InsertionParameter = 4
         report_editor.InsertionType = GetType(Aegis.ProjectTableItem)
     End Sub
@@ -355,11 +355,11 @@ Partial Public Class ReportEditor
         report_editor.InsertionType = GetType(Aegis.ProjectContext_CompareProductTable)
     End Sub
 
-    Private Sub ProjectComparisonTable_Click(sender As Object, e As EventArgs)
+    Private Sub ProjectComparisonTable_Click(sender As Object, e As EventArgs) Handles MenuItem23.Click
         report_editor.InsertionType = GetType(Aegis.ComparisonTableItem)
     End Sub
 
-    Private Sub ProjectCosts_Click(sender As Object, e As EventArgs)
+    Private Sub ProjectCosts_Click(sender As Object, e As EventArgs) Handles MenuItem25.Click
         report_editor.InsertionType = GetType(Aegis.ProjectContext_ScenarioCostsItemsTable)
     End Sub
 
@@ -387,7 +387,7 @@ Partial Public Class ReportEditor
     ''' <summary>
     ''' RingTableItem takes parameters 0 through 3 across this handler and the three that follow.
     ''' </summary>
-    Private Sub RingTableSegment0_Click(sender As Object, e As EventArgs)
+    Private Sub RingTableSegment0_Click(sender As Object, e As EventArgs) Handles MenuItem18.Click
         Me.report_editor.InsertionParameter = 0
         report_editor.InsertionType = GetType(Aegis.RingTableItem)
     End Sub
@@ -406,6 +406,30 @@ Partial Public Class ReportEditor
     Private Sub MenuItem20_Click(sender As Object, e As EventArgs) Handles MenuItem20.Click
         report_editor.InsertionParameter = 3
         report_editor.InsertionType = GetType(Aegis.RingTableItem)
+    End Sub
+
+    ''' <summary>
+    ''' The detonator tables of the ring, ring set and blast menus (count, by delay, by leg length and delay); the
+    ''' parameter is the table's context.
+    ''' </summary>
+    Private Sub DetonatorCountTable_Click(sender As Object, e As EventArgs) Handles MenuItem6.Click, MenuItem10.Click, MenuItem11.Click
+        report_editor.InsertionParameter = If(sender Is MenuItem6, IReportItem.ItemContext.Ring, If(sender Is MenuItem10, IReportItem.ItemContext.RingSet, IReportItem.ItemContext.Blast))
+        report_editor.InsertionType = GetType(Aegis.DetonatorCountTable)
+    End Sub
+
+    Private Sub DetonatorByDelayTable_Click(sender As Object, e As EventArgs) Handles MenuItem8.Click, MenuItem9.Click
+        report_editor.InsertionParameter = If(sender Is MenuItem8, IReportItem.ItemContext.RingSet, IReportItem.ItemContext.Blast)
+        report_editor.InsertionType = GetType(Aegis.DetonatorByDelayTable)
+    End Sub
+
+    Private Sub DetonatorByLegLengthAndDelayTable_Click(sender As Object, e As EventArgs) Handles btn_detonator_by_leg_length_and_delay_ring.Click, btn_detonator_by_leg_length_and_delay_rs.Click, btn_detonator_by_leg_length_and_delay.Click
+        report_editor.InsertionParameter = If(sender Is btn_detonator_by_leg_length_and_delay_ring, IReportItem.ItemContext.Ring, If(sender Is btn_detonator_by_leg_length_and_delay_rs, IReportItem.ItemContext.RingSet, IReportItem.ItemContext.Blast))
+        report_editor.InsertionType = GetType(Aegis.DetonatorByLegLengthAndDelayTable)
+    End Sub
+
+    ''' <summary>A ring view of the ring picked by its index in the ring set or blast (the item takes its context from which it is given).</summary>
+    Private Sub mi_ring_view_by_index_Click(sender As Object, e As EventArgs) Handles mi_ring_view_by_index_rs.Click, mi_ring_view_by_index_blast.Click
+        report_editor.InsertionType = GetType(Aegis.RingSetRingViewItem)
     End Sub
 
 #End Region

@@ -14,7 +14,7 @@ Public Class RichTextItem
 
     Private _symbolResolver As SymbolResolver
 
-    Private _CURRENT_VERSION As Integer
+    Private _CURRENT_VERSION As Integer = 1
 
     Private Const CONTEXT_PROPERTY_IDENTIFIER As String = "Context"
 

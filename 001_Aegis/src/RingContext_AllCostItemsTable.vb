@@ -23,7 +23,7 @@ Public Class RingContext_AllCostItemsTable
     Private _displayedUnit As CostModelTableItemHelper.DisplayedUnitType
     Public Const PI_DISPLAYED_UNIT As String = "DisplayedUnits"
 
-    Private _CURRENT_VERSION As Integer
+    Private _CURRENT_VERSION As Integer = 2
 
 #Region "Implemented Methods"
 

@@ -26,7 +26,7 @@ Public Class RingContext_ProductTable
     Public Const PI_PRODUCT_TYPE As String = "Product"
     Private _displayedUnit As CostModelTableItemHelper.DisplayedUnitType
     Public Const PI_DISPLAYED_UNIT As String = "DisplayedUnits"
-    Private _CURRENT_VERSION As Integer
+    Private _CURRENT_VERSION As Integer = 2
 
 #Region "Data generation"
     Protected Overrides Function GetHeader() As String()

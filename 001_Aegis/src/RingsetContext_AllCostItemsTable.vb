@@ -18,7 +18,7 @@ Public Class RingsetContext_AllCostItemsTable
     Public Const PI_CURRENCY_SYMBOL As String = "CurrencySymbol"
     Private _displayedUnit As CostModelTableItemHelper.DisplayedUnitType
     Public Const PI_DISPLAYED_UNIT As String = "DisplayedUnits"
-    Private _CURRENT_VERSION As Integer
+    Private _CURRENT_VERSION As Integer = 2
 
 
     Protected Overrides Function GetHeader() As String()

@@ -33,7 +33,7 @@ Partial Public Class RingsetContext_RingCostItemsTable
 
 #Region "Overrides"
 
-    Private _CURRENT_VERSION As Integer
+    Private _CURRENT_VERSION As Integer = 2
 
     'make sure to change table name (and gets/sets)
 

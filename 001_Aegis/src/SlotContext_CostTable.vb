@@ -25,7 +25,7 @@ Public Class SlotContext_CostTable
 
 	Public Const PI_DISPLAYED_UNIT As String = "DisplayedUnits"
 
-	Private _CURRENT_VERSION As Integer
+	Private _CURRENT_VERSION As Integer = 2
 
 	Protected Overrides Function GetHeader() As String()
 		Dim HeaderList() As String

@@ -20,7 +20,7 @@ Partial Public Class SlotContext_ProductTable
     Dim _displayedUnit As CostModelTableItemHelper.DisplayedUnitType
     Public Const PI_DISPLAYED_UNIT = NameOf(DisplayedUnits)
 
-    Dim _CURRENT_VERSION As Integer
+    Dim _CURRENT_VERSION As Integer = 2
 
     Protected Overrides Function GetHeader() As String()
         Dim values(_headers.Count - 1) As String

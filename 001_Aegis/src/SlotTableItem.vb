@@ -14,7 +14,7 @@ Inherits CustomTableWithTotalsItem
 
     Private _HoleSortOrder As UUBase.Common.Sorting.TableSortOptions.SortByOptions
 
-    Private _CURRENT_VERSION As Integer
+    Private _CURRENT_VERSION As Integer = 1
 
     Public Property HoleSortOrder() As UUBase.Common.Sorting.TableSortOptions.SortByOptions
         Get

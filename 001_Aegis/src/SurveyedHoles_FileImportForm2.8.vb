@@ -103,6 +103,70 @@ Partial Public Class SurveyedHoles_FileImportForm2
         BtnResetDrillPivotHeight.Visible = False
     End Sub
 
+    Private Sub BrowseButton_Click(sender As Object, e As EventArgs) Handles BrowseButton.Click
+        Dim extensions = {ProjectConstants.Aegis_SurveyHolesFileEntenstion, ProjectConstants.Iredes_SurveyHolesFileEntenstion, ProjectConstants.Csv_SurveyHolesFileEntenstion}
+        Dim files = Common.UserPrompts.OpenFileDialogPrompt(Me, My.Resources.UI_Strings.str_Select_Surveyed_Holes_File, String.Format("{0}, {1}, {2}|*{0};*{1};*{2}", extensions), True)
+        If files IsNot Nothing Then LoadFiles(files)
+    End Sub
+
+    ''' <summary>
+    ''' Reads the surveyed-hole files with the reader their extension calls for (the first rule that
+    ''' fits reads them all); a file the reader refuses is left out with the program's message. The
+    ''' rings read are matched to the planned ring set.
+    ''' </summary>
+    Private Sub LoadFiles(files As String())
+        If files.Any(Function(f) f.EndsWith(ProjectConstants.Aegis_SurveyHolesFileEntenstion, StringComparison.InvariantCultureIgnoreCase)) Then
+            _RingReaders = New UU_IO.SurveyedHolesXMLReader2()
+        ElseIf files.Any(Function(f) f.EndsWith(ProjectConstants.Iredes_SurveyHolesFileEntenstion)) Then
+            _RingReaders = New UU_IO.SurveyedHolesIREDESReader()
+        ElseIf files.Any(Function(f) f.EndsWith(ProjectConstants.Csv_SurveyHolesFileEntenstion)) Then
+            _RingReaders = New UU_IO.SurveyedHoleCSVPoint()
+        End If
+        If _RingReaders Is Nothing Then Return
+        For Each filename In files
+            Try
+                _RingReaders.Load(filename)
+            Catch ex As Exception When TypeOf ex Is UU_IO.AbstractRingReader.RingReaderException OrElse TypeOf ex Is System.Xml.XmlException
+                _RingReaders.FileDetails.RemoveAll(Function(fD) fD.Filename = filename)
+                MessageBox.Show(Me, String.Format(My.Resources.UI_Strings.str_Error_while_loading, filename, ex.Message), My.Resources.UI_Strings.str_Surveyed_Hole_Import_Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End Try
+        Next
+        Filenames = _RingReaders.FileDetails.Select(Function(fD) fD.Filename).ToList()
+        _PlannedRings = If(SourceRingSet, selectedStope)
+        RunExtraAssignmentsGenerateData()
+    End Sub
+
+    ''' <summary>
+    ''' The surveyed ring set is built from the matches and takes the planned ring set's place in a
+    ''' copy of its scenario, named for the survey, that joins the project (as the manual import does).
+    ''' </summary>
+    Private Sub OkButton_Click(sender As Object, e As EventArgs) Handles okButton.Click
+        If _PlannedRings Is Nothing OrElse _RingMatches Is Nothing Then Return
+        RingSetWithData_Original = _PlannedRings
+        RingSetWithNoData_Original = _PlannedRings
+        RingBindingList_generated = _RingMatches
+        HoleBindingList_generated = _RingMatchStates
+        GenerateRingSet()
+        Dim scenario = _PlannedRings.Scenario.Clone()
+        scenario.ID = ExportSurveyPlantoTestNameBuildMaker(scenario.ID, parentProject, 0)
+        scenario.RingSets.Remove(scenario.RingSets.First(Function(r) r.ID = _PlannedRings.ID))
+        scenario.RingSets.Add(RingSetWithData_generated)
+        parentProject.Scenarios.Add(scenario)
+        Close()
+    End Sub
+
+    Private Sub cbo_copy_charges_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbo_copy_charges.SelectedIndexChanged
+        CopyCharges = cbo_copy_charges.SelectedEnumValue
+    End Sub
+
+    Private Sub CadView_Click(sender As Object, e As EventArgs) Handles CadView.Click
+        DisplaySelectedHolePairsInCAD()
+    End Sub
+
+    Private Sub CadViewport_Load(sender As Object, e As EventArgs) Handles CadViewport.Load
+        CadViewport.ZoomFit()
+    End Sub
+
 
 #End Region
 

@@ -243,7 +243,7 @@ Partial Public Class RemoteDrillingTableHeader : Inherits TableHeader
 End Class
 
 Public Class RemoteDrillingTable : Inherits CustomTableItem
-    Private _version As Integer
+    Private _version As Integer = 1
     ''' <summary>
     ''' The read order must mirror writeToStream: base data and headers first, then the Int32
     ''' version.

@@ -316,7 +316,7 @@ Public Class WeightPerDelayTable
         SeparateExplosives = reader.ReadBoolean
     End Sub
 
-    Private _CURRENT_VERSION As Integer
+    Private _CURRENT_VERSION As Integer = 1
 
     Public Overrides Sub writeToStream(outputStream As Stream, saveAsReleaseVersion As Version)
         MyBase.writeToStream(outputStream, saveAsReleaseVersion)

@@ -190,10 +190,11 @@ Public Class HoleMatch : Implements INotifyPropertyChangedNotification
     Public Const SURVEYEDHOLE_PROPERTY_IDENTIFIER As String = "SurveyedHole"
     Private m_surveyedHole As Core.Hole
 
-    ''' <summary>A surveyed hole matched with the planned hole it was drilled for; either may be Nothing (not matched).</summary>
+    ''' <summary>A surveyed hole matched with the planned hole it was drilled for; either may be Nothing (not matched). It starts included, as a ring match does.</summary>
     Public Sub New(surveyedHole As Core.Hole, plannedHole As Core.Hole)
         m_surveyedHole = surveyedHole
         m_plannedHole = plannedHole
+        m_IncludedHole = True
     End Sub
 
     ''' <summary>

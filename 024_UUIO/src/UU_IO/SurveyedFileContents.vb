@@ -9,10 +9,10 @@ Namespace UU_IO
     <LicenseProvider(GetType(FreeLicenseProvider))>
     Public MustInherit Class AbstractRingReader
 
-        Protected _rings As List(Of UUBase.Common.Core.Ring)
+        Protected _rings As New List(Of UUBase.Common.Core.Ring)
         Protected _ringSetId As String
-        Protected _fileContents As List(Of SurveyedFileContents)
-        Protected _warnings As List(Of String)
+        Protected _fileContents As New List(Of SurveyedFileContents)
+        Protected _warnings As New List(Of String)
 
         Shared Sub New()
             LicenseManager.Validate(GetType(AbstractRingReader))

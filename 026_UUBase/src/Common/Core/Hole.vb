@@ -579,7 +579,7 @@ Namespace Common.Core
             End If
             Dim ranges = ChargeRanges()
             Dim plannedLength = ActiveLine.Length
-            Surveyed = surveyed
+            Me.Surveyed = surveyed
             AdjustCharges(ranges, plannedLength, ActiveLine.Length, SurveyChargeRule.AdjustCollarThenAdjustLength)
             _locked = True
         End Sub

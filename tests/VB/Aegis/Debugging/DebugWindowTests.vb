@@ -28,6 +28,18 @@ Namespace Aegis.Debugging
             End Using
         End Sub
 
+        <Fact>
+        Public Sub PullKeepsTheDebugWindowAndPullAndCloseClosesIt()
+            Dim form As New Global.Aegis.NewDebugForm(New Global.Aegis.GlobalSettings(), Nothing, Nothing, Nothing)
+            form.Show()
+            Dim bar = DirectCast(form.Controls.Find("Bar1", True)(0), Bar)
+            Dim pull = DirectCast(bar.Items("btn_pull_form_no_close"), ButtonItem)
+            pull.RaiseClick()
+            Assert.False(form.IsDisposed)
+            DirectCast(pull.SubItems("btn_pull_n_close"), ButtonItem).RaiseClick()
+            Assert.True(form.IsDisposed)
+        End Sub
+
     End Class
 
 End Namespace

@@ -8,17 +8,23 @@ Namespace Aegis.ImportExport
 
     ''' <summary>
     ''' The mesh files the import window takes, read by its importers as the import progress window
-    ''' runs them (a background worker each).
+    ''' runs them (a background worker each), and Surpac strings through the polyline import window.
     ''' </summary>
     Public Class MeshImportTests
+        Implements IDisposable
 
         Private Shared ReadOnly Tetrahedron As New List(Of Point3) From {New Point3(0, 0, 0), New Point3(1, 0, 0), New Point3(0, 1, 0), New Point3(0, 0, 1)}
 
-        Private Shared Function TempFile(name As String) As String
-            Dim folder = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
-            Directory.CreateDirectory(folder)
-            Return Path.Combine(folder, name)
+        Private ReadOnly _folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+
+        Private Function TempFile(name As String) As String
+            Directory.CreateDirectory(_folder)
+            Return Path.Combine(_folder, name)
         End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            If Directory.Exists(_folder) Then Directory.Delete(_folder, True)
+        End Sub
 
         Private Shared Sub Run(importer As Global.Aegis.WireframeFileImporter)
             importer.RunWorkerAsync()
@@ -81,6 +87,26 @@ Namespace Aegis.ImportExport
             Dim importer As New Global.Aegis.DXFMeshFileImporter(file, Length.Unit.Meters)
             Run(importer)
             Assert.Null(importer.AegisMeshes)
+        End Sub
+
+        <Fact>
+        Public Sub SurpacStringsAreImportedIntoTheProjectInOneGroup()
+            ' Two strings (number, Y, X, Z); a record of string number 0 ends each.
+            Dim file = TempFile("drive.str")
+            IO.File.WriteAllLines(file, {"drive,01-Jan-20,,", "1,0,0,0,", "1,10,0,0,", "0,0,0,0,", "2,0,10,0,", "2,10,20,5,", "0,0,0,0,"})
+            Dim settings As New Global.Aegis.GlobalSettings()
+            settings.ActiveProject = settings.CreateDefaultProject()
+            Using form As New Global.Aegis.ImportPolylineForm(settings)
+                DirectCast(form.Controls.Find("imperialRadioButton", True).Single(), RadioButton).Checked = False
+                ' The files as the file chooser leaves them, then OK.
+                Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+                form.GetType().GetField("polylineFiles", flags).SetValue(form, New List(Of String) From {file})
+                form.GetType().GetMethod("okButton_Click", flags).Invoke(form, {form, EventArgs.Empty})
+            End Using
+            Dim paths = settings.ActiveProject.CADPaths.OfType(Of Global.Aegis.AegisPath)().ToList()
+            Assert.Equal(2, paths.Count)
+            Assert.All(paths, Sub(p) Assert.Equal("drive", p.GroupName))
+            Assert.True(paths(1).Points.Last().EffectivelyEquals(New Point3(20, 10, 5), 0.000001))
         End Sub
 
     End Class

@@ -1,4 +1,6 @@
 Imports System.IO
+Imports UUBase.Common.Core
+Imports UUBase.Common.Math.Geometry
 Imports UUBase.Common.Serialization
 
 Namespace Aegis.Reports
@@ -9,6 +11,11 @@ Namespace Aegis.Reports
     ''' (and the project model they take) are in the build.
     ''' </summary>
     Public Class ReportTests
+
+        ' A new scenario is named by a hidden string (and a project with a nameless scenario can't be written): the tests name it.
+        Shared Sub New()
+            Global.Aegis.Scenario.DEFAULT_PREFIX = "Scenario"
+        End Sub
 
         Private Shared Function BuildReport() As Global.Aegis.Report
             Dim report As New Global.Aegis.Report() With {.ID = "Blast summary", .Description = "Test report"}
@@ -57,6 +64,66 @@ Namespace Aegis.Reports
                 Dim inked = Enumerable.Range(50, 300).Any(Function(x) Enumerable.Range(50, 40).Any(Function(y) bitmap.GetPixel(x, y).R < 128))
                 Assert.True(inked)
                 Assert.Equal(Color.White.ToArgb(), bitmap.GetPixel(600, 800).ToArgb())
+            End Using
+        End Sub
+
+        ''' <summary>A project whose ring set "Stope 1" holds two rings of three holes.</summary>
+        Private Shared Function NewProjectWithRingSet(ByRef ringSet As Global.Aegis.RingSet) As Global.Aegis.Project
+            Dim project As New Global.Aegis.Project()
+            ringSet = New Global.Aegis.RingSet("Stope 1", Global.Aegis.RingSet.SourceType.Generated, referenceLine:=New Global.Aegis.AegisPath({New Point3(0, -1, 0), New Point3(0, 10, 0)}, Color.Black, "Drive", ""))
+            project.ActiveScenario.RingSets.Add(ringSet)
+            Dim entities As New List(Of Global.Aegis.RingEntity)
+            For r = 0 To 1
+                Dim ring As New Ring("R" & (r + 1)) With {.plane = New Plane3(New Point3(0, r * 3.0, 0), New Vector3(0, 1, 0))}
+                For i = 0 To 2
+                    ring.Holes.Add(New Hole("H" & (i + 1), New Polyline({New Point3(i * 2.0, r * 3.0, 0), New Point3(i * 2.0, r * 3.0, 10)}), 0.045))
+                Next
+                entities.Add(New Global.Aegis.RingEntity(ringSet, ring))
+            Next
+            Call New Global.Aegis.AddRingsToRingsetCommand(entities, ringSet).Execute()
+            Return project
+        End Function
+
+        ''' <summary>
+        ''' The main window's way with a ring-set template (Main.14, gallery item clicked): the report the template makes for
+        ''' the ring set (a ring page for each ring, with the ring menu's detonator count table) is kept with the ring set,
+        ''' each page is drawn as the preview draws it, and the report is written with the project and read back.
+        ''' </summary>
+        <Fact>
+        Public Sub RingSetTemplateGivesAPagePerRingKeptWithTheProject()
+            Dim ringSet As Global.Aegis.RingSet = Nothing
+            Dim project = NewProjectWithRingSet(ringSet)
+            Dim template As New Global.Aegis.Report() With {.ID = "Ring sheet", .Type = Global.Aegis.Report.ReportType.RingSetReport}
+            Dim templatePage As New Global.Aegis.ReportPage()
+            templatePage.Add(New Global.Aegis.TextItem() With {.Text = "Ring {Ring} of {RingSet}", .Location = New Point(50, 50), .Size = New Size(300, 40)})
+            templatePage.Add(New Global.Aegis.DetonatorCountTable(Global.Aegis.IReportItem.ItemContext.Ring) With {.Location = New Point(50, 150), .Size = New Size(300, 200)})
+            template.Add(templatePage)
+
+            Using report As New Global.Aegis.Report(template.Clone(), ringSet)
+                Dim binary = Global.Aegis.BinaryReport.ApplyReportTemplate(report, ringSet)
+                Assert.Same(binary, ringSet.BinaryReports.Single())
+                Assert.Equal({0, 1}, report.Select(Function(page) page.Index))
+                For Each page In report
+                    page.Project = project
+                    Using bitmap As New Bitmap(850, 1100), g = Graphics.FromImage(bitmap)
+                        g.Clear(Color.White)
+                        For Each item As Global.Aegis.IReportItem In page
+                            item.Measure(g)
+                            item.Draw(g)
+                        Next
+                        Assert.True(Enumerable.Range(50, 300).Any(Function(x) Enumerable.Range(50, 40).Any(Function(y) bitmap.GetPixel(x, y).R < 128)))
+                    End Using
+                Next
+            End Using
+
+            Dim ms As New MemoryStream()
+            project.WriteToStream(ms, calmeZo.Aegis.Base.Version.MostRecent)
+            ms.Position = 0
+            Dim kept = New Global.Aegis.Project(ms).ActiveScenario.RingSets.Single().BinaryReports.Single()
+            Assert.Equal("Ring sheet", kept.Name)
+            Using reread = kept.RehydrateReport()
+                Assert.Equal(2, reread.Count)
+                Assert.All(reread, Sub(page) Assert.Equal(Global.Aegis.IReportItem.ItemContext.Ring, page.OfType(Of Global.Aegis.DetonatorCountTable)().Single().Context))
             End Using
         End Sub
 

@@ -1,0 +1,103 @@
+Imports System.Reflection
+Imports UUBase.Common.Core
+Imports UUBase.Common.Math.Geometry
+Imports AegisProject = Aegis.Project
+
+Namespace Aegis.Analysis
+
+    ''' <summary>
+    ''' The analyses of a blast as the main window opens them on the active blast: the break cavity
+    ''' (IsosurfaceForm), then its dilution (BlastDilutionForm), each window shown and left to its
+    ''' background work, its results read where the window puts them. The windows are not put on
+    ''' screen (Mono's X11 border painting throws under Xvfb): their Shown handlers are run instead.
+    ''' </summary>
+    Public Class BlastAnalysisTests
+
+        Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+
+        ''' <summary>A project whose blast holds the charges (2 m to 9 m) of a ring of two vertical holes 2 m apart.</summary>
+        Private Shared Function NewSettingsWithBlast(ByRef blast As Global.Aegis.Blast) As Global.Aegis.GlobalSettings
+            Dim project As New AegisProject()
+            Dim ringSet As New Global.Aegis.RingSet("Stope 1", Global.Aegis.RingSet.SourceType.Generated, referenceLine:=New Global.Aegis.AegisPath({New Point3(0, -1, 0), New Point3(0, 10, 0)}, Color.Black, "Drive", ""))
+            project.ActiveScenario.RingSets.Add(ringSet)
+            project.ActiveScenario.ActiveRingSet = ringSet
+            Dim ring As New Ring("R1") With {.plane = New Plane3(New Point3(0, 0, 0), New Vector3(0, 1, 0))}
+            For i As Integer = 0 To 1
+                Dim hole As New Hole("H" & (i + 1), New Polyline({New Point3(i * 2.0, 0, 0), New Point3(i * 2.0, 0, 10)}), 0.045)
+                hole.Charges.Add(New Charge(hole.Polyline.CloneSection(2.0, 9.0), New Explosive("ANFO", "ANFO", 850, 3.7, Nothing), 0.04))
+                ring.Holes.Add(hole)
+            Next
+            Call New Global.Aegis.AddRingsToRingsetCommand({New Global.Aegis.RingEntity(ringSet, ring)}, ringSet).Execute()
+            blast = New Global.Aegis.Blast("B1") With {.Color = Color.Red}
+            project.ActiveScenario.Blasts.Add(blast)
+            project.ActiveScenario.ActiveBlast = blast
+            Dim io As New Global.Aegis.BlastManagementFormInteractionObject(project)
+            io.SelectAllInActiveRingSet()
+            io.AssignSelectedChargesToBlast(blast)
+            Return New Global.Aegis.GlobalSettings() With {.ActiveProject = project}
+        End Function
+
+        ''' <summary>Lets the window's background work post its results back, until done says so (at most a minute).</summary>
+        Private Shared Sub WaitFor(done As Func(Of Boolean))
+            Dim waited = Stopwatch.StartNew()
+            While Not done() AndAlso waited.Elapsed.TotalSeconds < 60
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            End While
+            Assert.True(done())
+        End Sub
+
+        Private Shared Sub Click(form As Form, handler As String)
+            form.GetType().GetMethod(handler, Flags).Invoke(form, {form, EventArgs.Empty})
+        End Sub
+
+        ''' <summary>The break cavity computed and accepted, as Main's Blast_IsosurfaceActiveButton opens it.</summary>
+        Private Shared Sub ComputeBreakCavity(settings As Global.Aegis.GlobalSettings, blast As Global.Aegis.Blast)
+            Using viewport As New UU_CAD.CADViewportControl(), form As New Global.Aegis.IsosurfaceForm(settings, viewport, blast)
+                form.IsoDistance = 1.0
+                form.Resolution = 0.25
+                Click(form, "IsosurfaceForm_Shown")
+                WaitFor(Function() blast.BreakMesh IsNot Nothing)
+                Click(form, "OnOkButtonClick")
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub BreakCavityOfABlastReachesTheIsoDistanceRoundItsCharges()
+            Dim blast As Global.Aegis.Blast = Nothing
+            Dim settings = NewSettingsWithBlast(blast)
+            ComputeBreakCavity(settings, blast)
+
+            Dim box = blast.BreakMesh.BoundingBox
+            Assert.Equal({-1.0, -1.0, 1.0, 3.0, 1.0, 10.0}, {box.Item1.X, box.Item1.Y, box.Item1.Z, box.Item2.X, box.Item2.Y, box.Item2.Z}.Select(Function(v) Math.Round(v * 4) / 4))
+            ' No contact mesh: all the rock broken is ore, about two cylinders of radius 1 m and 7 m with their end caps.
+            Dim expected = 2 * (Math.PI * 7 + 4 / 3.0 * Math.PI)
+            Assert.InRange(blast.OreVolumeBroken, 0.9 * expected, 1.1 * expected)
+            Assert.Equal(0.0, blast.HostRockVolumeBroken)
+        End Sub
+
+        ''' <summary>The dilution window as Main's dilutionButton opens it on the active blast.</summary>
+        <Fact>
+        Public Sub DilutionSplitsTheCavityOutsideTheVoidsIntoOreAndHostRock()
+            Dim blast As Global.Aegis.Blast = Nothing
+            Dim settings = NewSettingsWithBlast(blast)
+            ComputeBreakCavity(settings, blast)
+            Dim cavity = blast.OreVolumeBroken
+            ' The drive below the ring cuts off the bottom caps of the cavity (below z = 2 m); the ore
+            ' contact holds the cavity of the first hole (x < 1 m), the second one's is host rock.
+            Dim meshes = settings.ActiveProject.CADMeshes
+            meshes.Add(New Global.Aegis.AegisMesh(Mesh.CreateBox(New Point3(-2, -2, -1), New Point3(4, 2, 2)), Color.Gray, "Drive", "", Global.Aegis.AegisMesh.MeshType.Void))
+            meshes.Add(New Global.Aegis.AegisMesh(Mesh.CreateBox(New Point3(-2, -2, -1), New Point3(1, 2, 12)), Color.Gold, "Ore", "", Global.Aegis.AegisMesh.MeshType.Contact))
+            Using form As New Global.Aegis.BlastDilutionForm(settings, blast)
+                form.ComputeResolution = 0.25
+                Click(form, "cadviewportcontrol1_CadItemsAdded")
+                WaitFor(Function() form.GetType().GetField("_cancellationTokenSource", Flags).GetValue(form) Is Nothing)
+            End Using
+            Dim half = (cavity - 2 * (2 / 3.0 * Math.PI)) / 2
+            Assert.InRange(blast.OreVolumeBroken, 0.93 * half, 1.07 * half)
+            Assert.InRange(blast.HostRockVolumeBroken, 0.93 * half, 1.07 * half)
+        End Sub
+
+    End Class
+
+End Namespace
