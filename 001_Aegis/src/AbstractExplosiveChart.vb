@@ -9,7 +9,9 @@ Partial Public MustInherit Class AbstractExplosiveChart
     Implements IBaseOrTargetUnit
 
     Protected _designSeries As ChartSeries
-    Protected _diameterConverter As LengthConverter
+    ' Diameters in the base unit and in inches, as the explosive calculator (the charts' host that hands
+    ' them its design diameter) shows them.
+    Protected _diameterConverter As New LengthConverter(Length.Unit.[in])
     Protected _explosive As Explosive
     Protected _showDesignValue As Boolean
     Protected _designDiameter As Double
@@ -19,6 +21,12 @@ Partial Public MustInherit Class AbstractExplosiveChart
     Protected _DisplayBaseUnits As Boolean
 
     Protected MustOverride Sub setupPlot()
+
+    ''' <summary>The series are made at once in the units set, and again when the units change.</summary>
+    Public Sub New()
+        InitializeComponent()
+        setupPlot()
+    End Sub
 
     Public MustOverride Sub UpdatePlots()
     Public MustOverride Sub UpdateDesignPlot()

@@ -42,13 +42,13 @@ Public Class AxisDisplaySettingsSection
     Private Sub InitGUIbindings()
         'minor stepsize
         lcwu_minor_step.DataBindings.Clear()
-        If _settings IsNot Nothing Then lcwu_minor_step.DataBindings.Add(New Binding("UnitValue", _settings, "StepSize", True, DataSourceUpdateMode.OnPropertyChanged))
+        If _settings IsNot Nothing Then lcwu_minor_step.DataBindings.Add(New Binding("BaseValue", _settings, "StepSize", True, DataSourceUpdateMode.OnPropertyChanged))
         ' Both step inputs are disabled while AutomaticStepsize is True.
         If _settings IsNot Nothing Then lcwu_minor_step.DataBindings.Add(New UUBase.Common.Databinding.NegateBinding("Enabled", _settings, "AutomaticStepSize"))
 
         'MajorStepsize with unit
         lcwu_major_step.DataBindings.Clear()
-        If _settings IsNot Nothing Then lcwu_major_step.DataBindings.Add(New Binding("UnitValue", _settings, "MajorStep", True, DataSourceUpdateMode.OnPropertyChanged))
+        If _settings IsNot Nothing Then lcwu_major_step.DataBindings.Add(New Binding("BaseValue", _settings, "MajorStep", True, DataSourceUpdateMode.OnPropertyChanged))
         If _settings IsNot Nothing Then lcwu_major_step.DataBindings.Add(New UUBase.Common.Databinding.NegateBinding("Enabled", _settings, "AutomaticStepSize"))
 
         'automatic stepsize
@@ -57,10 +57,10 @@ Public Class AxisDisplaySettingsSection
 
         'major line style
         lspb_major.DataBindings.Clear()
-        If _settings IsNot Nothing Then lspb_major.DataBindings.Add(New Binding("LineStyle", _settings, "MajorLineStyle", True, DataSourceUpdateMode.OnPropertyChanged))
+        If _settings IsNot Nothing Then lspb_major.DataBindings.Add(New Binding("SelectedLineStyle", _settings, "MajorLineStyle", True, DataSourceUpdateMode.OnPropertyChanged))
         'minor line style
         lspb_minor.DataBindings.Clear()
-        If _settings IsNot Nothing Then lspb_minor.DataBindings.Add(New Binding("LineStyle", _settings, "MinorLineStyle", True, DataSourceUpdateMode.OnPropertyChanged))
+        If _settings IsNot Nothing Then lspb_minor.DataBindings.Add(New Binding("SelectedLineStyle", _settings, "MinorLineStyle", True, DataSourceUpdateMode.OnPropertyChanged))
 
         'show major grid
         chk_show_major.DataBindings.Clear()
@@ -80,11 +80,11 @@ Public Class AxisDisplaySettingsSection
 
         'prefix
         txtbx_axis_prefix.DataBindings.Clear()
-        If _settings IsNot Nothing Then txtbx_axis_prefix.DataBindings.Add(New Binding("Text", _settings, "Prefix", True, DataSourceUpdateMode.OnPropertyChanged))
+        If _settings IsNot Nothing Then txtbx_axis_prefix.DataBindings.Add(New Binding("Text", _settings, "LabelPrefix", True, DataSourceUpdateMode.OnPropertyChanged))
 
         'suffix
         txtbx_axis_suffix.DataBindings.Clear()
-        If _settings IsNot Nothing Then txtbx_axis_suffix.DataBindings.Add(New Binding("Text", _settings, "Suffix", True, DataSourceUpdateMode.OnPropertyChanged))
+        If _settings IsNot Nothing Then txtbx_axis_suffix.DataBindings.Add(New Binding("Text", _settings, "LabelSuffix", True, DataSourceUpdateMode.OnPropertyChanged))
 
         'text style
         ts_axis_labels.DataBindings.Clear()
@@ -92,21 +92,21 @@ Public Class AxisDisplaySettingsSection
 
         'rounding
         ud_label_rounding.DataBindings.Clear()
-        If _settings IsNot Nothing Then ud_label_rounding.DataBindings.Add(New Binding("Value", _settings, "Rounding", True, DataSourceUpdateMode.OnPropertyChanged))
-        If _settings IsNot Nothing Then ud_label_rounding.DataBindings.Add(New Binding("Enabled", _settings, "AutomaticRounding", True, DataSourceUpdateMode.OnPropertyChanged))
+        If _settings IsNot Nothing Then ud_label_rounding.DataBindings.Add(New Binding("Value", _settings, "LabelRounding", True, DataSourceUpdateMode.OnPropertyChanged))
+        If _settings IsNot Nothing Then ud_label_rounding.DataBindings.Add(New Binding("Enabled", _settings, "ApplyRounding", True, DataSourceUpdateMode.OnPropertyChanged))
 
         'auto rounding
         chck_label_auto_rounding.DataBindings.Clear()
-        ' The check box shows the inverse of AutomaticRounding, while the rounding input above is
+        ' The check box shows the inverse of ApplyRounding, while the rounding input above is
         ' enabled when the property is True.
-        If _settings IsNot Nothing Then chck_label_auto_rounding.DataBindings.Add(New UUBase.Common.Databinding.NegateBinding("Checked", _settings, "AutomaticRounding"))
+        If _settings IsNot Nothing Then chck_label_auto_rounding.DataBindings.Add(New UUBase.Common.Databinding.NegateBinding("Checked", _settings, "ApplyRounding"))
 
         'text offset
         ii_text_offset.DataBindings.Clear()
-        If _settings IsNot Nothing Then ii_text_offset.DataBindings.Add(New Binding("Value", _settings, "LabelOffset", True, DataSourceUpdateMode.OnPropertyChanged))
+        If _settings IsNot Nothing Then ii_text_offset.DataBindings.Add(New Binding("Value", _settings, "TextOffsetFromLine", True, DataSourceUpdateMode.OnPropertyChanged))
         'text offset along line
         ii_text_offset_along_line.DataBindings.Clear()
-        If _settings IsNot Nothing Then ii_text_offset_along_line.DataBindings.Add(New Binding("Value", _settings, "LabelOffsetAlongLine", True, DataSourceUpdateMode.OnPropertyChanged))
+        If _settings IsNot Nothing Then ii_text_offset_along_line.DataBindings.Add(New Binding("Value", _settings, "TextOffsetAlongLine", True, DataSourceUpdateMode.OnPropertyChanged))
 
     End Sub
 

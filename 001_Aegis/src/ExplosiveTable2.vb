@@ -21,6 +21,20 @@ Partial Public Class ExplosiveTable2
         ReadFromStream(inputStream)
     End Sub
 
+    ''' <summary>The table of a context (IReportItem.ItemContext as a number), as the report editor's menus insert it.</summary>
+    Public Sub New(context As Integer)
+        Me.New()
+        _context = CType(context, IReportItem.ItemContext)
+    End Sub
+
+    ''' <summary>Reads what writeToStream writes: the table with its columns, then the version and the context.</summary>
+    Public Overrides Sub ReadFromStream(inputStream As Stream)
+        ReadFromStreamAndReadHeaders(inputStream, GetType(PerExplosiveTableHeader))
+        Dim reader As New BinaryReader(inputStream)
+        calmeZo.Utilities.Serialization.Binary.VersionHelpers.CheckVersion(_CURRENT_VERSION, reader.ReadInt32(), Me.GetType.Name)
+        _context = CType(reader.ReadInt32(), IReportItem.ItemContext)
+    End Sub
+
 
     <Editor(GetType(PerExplosiveTableHeader.CollectionEditor), GetType(System.Drawing.Design.UITypeEditor))>
     Public ReadOnly Property Columns As ObservableCollectionWithElementPropertyChanged(Of TableHeader)
@@ -163,5 +177,5 @@ Partial Public Class ExplosiveTable2
             Return My.Resources.UI_Strings.str_Explosive_Table
         End Get
     End Property
-    Private _CURRENT_VERSION As Integer
+    Private _CURRENT_VERSION As Integer = 1
 End Class

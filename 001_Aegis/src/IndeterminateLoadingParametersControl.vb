@@ -30,7 +30,7 @@ Public Class IndeterminateLoadingParametersControl
     ''' Holds only the edits made since the last DisplayLoadingParameters. Each key must be an exact
     ''' LoadingParameters property name, because ApplyChanges looks it up by reflection.
     ''' </summary>
-    Private m_parameters As Dictionary(Of String, Object)
+    Private m_parameters As New Dictionary(Of String, Object)
 
     ''' <summary>
     ''' False while DisplayLoadingParameters is pushing values into the controls, so the
@@ -229,7 +229,7 @@ Public Class IndeterminateLoadingParametersControl
 
             'Only the first load parameter is observed
 
-            If GetPropertyValue("ExplosiveUniqueId") Then
+            If GetPropertyValue("Explosive") Then
                 selectedExplosive = m_selectedParameters(0).Explosive
             End If
 
@@ -357,7 +357,7 @@ Public Class IndeterminateLoadingParametersControl
             ' Assumes DataSource is still the list built in DisplayLoadingParameters, in the same
             ' order.
             Dim explosive_id As DisplayProviderIdentification = CType(explosiveSandComboControl.DataSource, IEnumerable(Of ComboBoxDataView(Of Integer))).ElementAtOrDefault(explosiveSandComboControl.SelectedIndex).ID
-            RaiseBoundParameterChanged("ExplosiveUniqueId", m_explosives.GetItem(explosive_id))
+            RaiseBoundParameterChanged("Explosive", m_explosives.GetItem(explosive_id))
         End If
     End Sub
 

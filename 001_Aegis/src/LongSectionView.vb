@@ -489,6 +489,16 @@ Public Class LongSectionView
         End If
     End Sub
 
+    ''' <summary>A view with its default settings (as the report editor's menu inserts it).</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>The view read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
     <System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)>
     Public Overrides Sub ReadFromStream(inputStream As IO.Stream)
         MyBase.ReadFromStream(inputStream)

@@ -378,14 +378,12 @@ Partial Public Class Main
 
         Using g As Graphics = Me.CreateGraphics()
             For Each ring As RingEntity In Me.mySelectedRingSet.RingEntities
-                ' A ring that raises ArgumentException while its item is built is left out of the
-                ' list, and the loop goes on.
                 Try
-                    Dim item As New DevComponents.Editors.ComboItem(ring.Id.Replace("", ""))
+                    Dim item As New DevComponents.Editors.ComboItem(ring.Id)
                     item.Image = My.Resources.ring_16x16
                     ' The width is measured on the raw Id, not on the displayed text.
                     Dim size As SizeF = g.MeasureString(ring.Id, Me.ringComboBox.ComboBoxEx.Font)
-                    width = size.Width + item.Image.Width
+                    width = size.Width + If(item.Image Is Nothing, 0, item.Image.Width)
                     ' The drop-down only ever grows. For example, 84.3 px of text plus a 16 px
                     ' icon plus 10 px padding is 110.3, which CInt rounds to 110.
                     If width + 10.0F > Me.ringComboBox.DropDownWidth Then
@@ -482,7 +480,7 @@ Partial Public Class Main
 
         Using g As Graphics = Me.CreateGraphics()
             For Each rs As RingSet In Me.myRingSets
-                Dim item As New DevComponents.Editors.ComboItem(rs.ID.Replace("", ""))
+                Dim item As New DevComponents.Editors.ComboItem(rs.ID)
                 item.Image = Me.ProjectTreeControl.RingSetContainerNode.getIcon(ProjectTree.NodeClass.AbstractProjectTreeNode.StatusTypes.OkStatus, True)
                 Dim size As SizeF = g.MeasureString(rs.ID, Me.ringSetComboBox.ComboBoxEx.Font)
                 ' The icon may be Nothing, so its width counts as 0. The padding and grow-only

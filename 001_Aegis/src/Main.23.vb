@@ -216,7 +216,7 @@ Partial Public Class Main
             For Each bl As Blast In sc.Blasts
                 ' Each item's Tag holds its Blast. The selection handlers read the active blast
                 ' back from that Tag.
-                Dim itm As New DevComponents.Editors.ComboItem(bl.Id.Replace(Chr(28864), Chr(28868)))
+                Dim itm As New DevComponents.Editors.ComboItem(bl.Id.Replace(ChrW(28864), ChrW(28868)))
                 itm.Tag = bl
                 cbo.Items.Add(itm)
                 ' Matching is by reference, so only the scenario's own active blast instance is

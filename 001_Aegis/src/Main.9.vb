@@ -14,6 +14,7 @@ Partial Public Class Main
 
         AssignDefaultRepository()
         InitializeMenus()
+        DotNetBarManager1.RegisterProjectDockContainer(ProjectDockableWindow, Bar1)
 
         'get settings from My.Settings
         If myu.SizeMap.ContainsKey(String.Format(MAIN_FORM_SIZE_KEY, Name)) Then
@@ -43,6 +44,11 @@ Partial Public Class Main
             .add(Me, "ActiveHostRock", "HostRock")
             .add(Me, "ActiveLegend", "Legend")
             .add(Me, "BlockModel", "BlockModel")
+            ' The 3-D view shows the project's wireframes, lines, planes and rings.
+            .add(CadViewport, "CADMeshes", "CADMeshes")
+            .add(CadViewport, "CADPaths", "CADPaths")
+            .add(CadViewport, "CADPlanes", "CADPlanes")
+            .add(CadViewport, "CADEntities", "CADEntities")
             With .BindingProperty("ActiveScenario")
                 .add(Me, "RingSets", "RingSets")
                 .add(Me, "SelectedRingSet", "ActiveRingSet")

@@ -17,7 +17,7 @@ Public Class MeshCleanState
     Private mToast As AegisToastNotification
 
 #Region "Properties"
-    Public Property SelectionSet As List(Of AegisMesh)
+    Public Property SelectionSet As New List(Of AegisMesh)
 
 #End Region
 

@@ -93,7 +93,7 @@ Public Class MeshColorState : Inherits UIState
     ''' <summary>
     ''' CAD Meshes that are currently selected in the CAD view. 
     ''' </summary>
-    Public Property SelectionSet As List(Of AegisMesh)
+    Public Property SelectionSet As New List(Of AegisMesh)
 
     Public Sub New()
 
@@ -107,8 +107,7 @@ Public Class MeshColorState : Inherits UIState
     End Function
 
     ''' <summary>
-    ''' SelectionSet must already be assigned, because Clear is called on it and it is never
-    ''' created here.
+    ''' SelectionSet is emptied on entry.
     ''' </summary>
     Public Overrides Sub beginState()
         RemoveHandler activeViewport.SelectionChanged, AddressOf _SelectionChanged
@@ -209,7 +208,7 @@ Public Class DeleteMeshState
     ''' <summary>
     ''' CAD Meshes that are currently selected in the CAD view. 
     ''' </summary>
-    Public Property SelectionSet As List(Of AegisMesh)
+    Public Property SelectionSet As New List(Of AegisMesh)
 
     Public Shared Function getInstance() As DeleteMeshState
         If _instance Is Nothing Then
@@ -219,8 +218,7 @@ Public Class DeleteMeshState
     End Function
 
     ''' <summary>
-    ''' SelectionSet must already be assigned. Its contents from the last run remain until this
-    ''' Clear.
+    ''' Its contents from the last run remain until this Clear.
     ''' </summary>
     Public Overrides Sub beginState()
         RemoveHandler activeViewport.SelectionChanged, AddressOf _SelectionChanged

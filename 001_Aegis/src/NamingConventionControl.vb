@@ -57,18 +57,18 @@ Public Class NamingConventionControl
 
         tb_prefix.DataBindings.Add("Text", NamingConvention, "Prefix", False, DataSourceUpdateMode.OnPropertyChanged)
         tb_suffix.DataBindings.Add("Text", NamingConvention, "Suffix", False, DataSourceUpdateMode.OnPropertyChanged)
-        cb_show_leading_zeros.DataBindings.Add("Checked", NamingConvention, "ShowLeadingZeros", False, DataSourceUpdateMode.OnPropertyChanged)
-        ii_pad_digits.DataBindings.Add("Value", NamingConvention, "NumDigitsToPad", False, DataSourceUpdateMode.OnPropertyChanged)
+        cb_show_leading_zeros.DataBindings.Add("Checked", NamingConvention, "ShowLeadingZeroes", False, DataSourceUpdateMode.OnPropertyChanged)
+        ii_pad_digits.DataBindings.Add("Value", NamingConvention, "DigitsToPadTo", False, DataSourceUpdateMode.OnPropertyChanged)
 
         cb_is_numeric.DataBindings.Add("Checked", NamingConvention, "IsNumeric", False, DataSourceUpdateMode.OnPropertyChanged)
-        ii_starting_index.DataBindings.Add("Value", NamingConvention, "StartingIndex", False, DataSourceUpdateMode.OnPropertyChanged)
+        ii_starting_index.DataBindings.Add("Value", NamingConvention, "StartIndex", False, DataSourceUpdateMode.OnPropertyChanged)
         ii_increment.DataBindings.Add("Value", NamingConvention, "Increment", False, DataSourceUpdateMode.OnPropertyChanged)
-        cb_reverse_order.DataBindings.Add("Checked", NamingConvention, "ReverseOrder", False, DataSourceUpdateMode.OnPropertyChanged)
+        cb_reverse_order.DataBindings.Add("Checked", NamingConvention, "UseReverseOrder", False, DataSourceUpdateMode.OnPropertyChanged)
 
         ' The combo's binding is cleared here rather than in RemoveDataBindings, so it is reset on
         ' every setup.
         cbo_naming_convention.DataBindings.Clear()
-        cbo_naming_convention.DataBindings.Add("SelectedValue", NamingConvention, "NamingConvention", False, DataSourceUpdateMode.OnPropertyChanged)
+        cbo_naming_convention.DataBindings.Add("SelectedValue", NamingConvention, "RingNameOriginPosition", False, DataSourceUpdateMode.OnPropertyChanged)
         ' Brings pad-digit enablement in line with the newly bound Checked value.
         onNamingConventionChanged()
 

@@ -439,7 +439,7 @@ Public Class RingRenderer2D
 #Region "Drawing"
 
     Private Function PrimingPointSettings() As RingViewPrimingPointDisplaySettings
-        Return If(RendererDisplaySettings?.PrimingPointDisplaySettings, New RingViewPrimingPointDisplaySettings())
+        Return If(RendererDisplaySettings?.PrimingPointDisplaySettings, RingViewPrimingPointDisplaySettings.DefaultValue())
     End Function
 
     ''' <summary>The lines of other rings' holes (or charges) taken into this plane.</summary>

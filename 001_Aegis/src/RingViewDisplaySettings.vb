@@ -36,7 +36,7 @@ Public Class RingViewDisplaySettings : Implements INotifyPropertyChanged : Imple
         Get
             ' Created on first read without raising PropertyChanged. After this is set to Nothing,
             ' the next read returns a new default instance instead of Nothing.
-            If m_PrimingPointDisplaySettings Is Nothing Then m_PrimingPointDisplaySettings = New RingViewPrimingPointDisplaySettings()
+            If m_PrimingPointDisplaySettings Is Nothing Then m_PrimingPointDisplaySettings = RingViewPrimingPointDisplaySettings.DefaultValue()
             Return m_PrimingPointDisplaySettings
         End Get
         Set(ByVal value As RingViewPrimingPointDisplaySettings)

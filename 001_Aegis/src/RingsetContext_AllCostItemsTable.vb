@@ -15,6 +15,12 @@ Public Class RingsetContext_AllCostItemsTable
         MyBase.New(True)
     End Sub
 
+    ''' <summary>The table read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As System.IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
     Public Const PI_CURRENCY_SYMBOL As String = "CurrencySymbol"
     Private _displayedUnit As CostModelTableItemHelper.DisplayedUnitType
     Public Const PI_DISPLAYED_UNIT As String = "DisplayedUnits"

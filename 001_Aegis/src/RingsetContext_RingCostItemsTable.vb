@@ -13,6 +13,12 @@ Partial Public Class RingsetContext_RingCostItemsTable
         MyBase.New(True)
     End Sub
 
+    ''' <summary>The table read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As System.IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
 #Region "Properties"
 
     'FIXED: LZM-N3WHSE needs to be TableField of currency symbols so that they can be Readonly

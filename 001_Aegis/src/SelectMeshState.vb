@@ -11,7 +11,7 @@ Public Class SelectMeshState
 
     Private Shared instance As SelectMeshState
 
-    Private _selectionSet As List(Of AegisMesh)
+    Private _selectionSet As New List(Of AegisMesh)
     Private _desiredNumberOfMeshes As Integer
     Private _message As String
 

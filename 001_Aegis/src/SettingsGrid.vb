@@ -1,4 +1,10 @@
 Public Class SettingsGrid
+    ''' <summary>Each grid builds its columns when it is made (its hosts' designers set its units before it is shown).</summary>
+    Public Sub New()
+        InitializeComponent()
+        InitializeControls()
+    End Sub
+
     ''' <summary>
     ''' Removes every binding on the grid. Overrides should call this before adding their own,
     ''' because Windows Forms rejects a second binding to the same property.

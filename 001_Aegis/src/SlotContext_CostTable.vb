@@ -282,4 +282,10 @@ Public Class SlotContext_CostTable
 	Public Sub New()
 		MyBase.New(True)
 	End Sub
+
+	''' <summary>The table read from the stream (as the report page reads its items).</summary>
+	Public Sub New(inputStream As System.IO.Stream)
+		Me.New()
+		ReadFromStream(inputStream)
+	End Sub
 End Class

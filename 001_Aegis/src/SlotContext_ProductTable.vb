@@ -14,6 +14,12 @@ Partial Public Class SlotContext_ProductTable
         MyBase.New(True)
     End Sub
 
+    ''' <summary>The table read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As System.IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
     Public Const PI_CURRENCY_SYMBOL = NameOf(CurrencySymbol)
     Dim _productType As CostModelTableItemHelper.ProductType
     Public Const PI_PRODUCT_TYPE = "Product"

@@ -10,6 +10,12 @@ Inherits CustomTableWithTotalsItem
     Public Sub New()
         MyBase.New(True)
     End Sub
+
+    ''' <summary>The table read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As System.IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
     Public Const PI_HOLE_SORT_ORDER = "HoleSortOrder" 'Is supposed to be an enum of type TableSortOptions.SortByOptions
 
     Private _HoleSortOrder As UUBase.Common.Sorting.TableSortOptions.SortByOptions

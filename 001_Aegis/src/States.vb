@@ -24,7 +24,7 @@ Public Class ExportMeshState
         Return CurrentInstance
     End Function
 
-    Public Property SelectionSet As List(Of UU_CAD.CADMesh)
+    Public Property SelectionSet As New List(Of UU_CAD.CADMesh)
 
     Public Overrides Sub beginState()
         ' Removing first keeps this shared instance from holding the handler twice when the

@@ -103,6 +103,7 @@ Public Class StopeLayoutControl
         Dim renderer As New StopeRenderer2D(plane, _ringSet.RingEntities)
         With renderer
             .RendererDisplaySettings = RendererSettings()
+            .AdjacentRingSettings = New AdjacentRingsDisplaySettings()
             .ReferenceLine = _ringSet.ReferenceLine
             .ReferenceLinesUsedToCalculateCenter = {_ringSet.ReferenceLine}.ToList()
             .ShowReferenceLine = True
@@ -114,6 +115,12 @@ Public Class StopeLayoutControl
             .IsMetric = ControlGlobalSettings Is Nothing OrElse ControlGlobalSettings.ActiveProject Is Nothing OrElse ControlGlobalSettings.ActiveProject.Metric
             .SelectedRing = _ringSet.SelectedRing
             .OverlayGrid = If(_viewType = ViewType.PlanView, SectionRenderer2D.GridOverlyType.PlanGrid, SectionRenderer2D.GridOverlyType.ElevationGrid)
+            ' Hole crossings, collars and toes in the theme's colours.
+            If ControlGlobalSettings IsNot Nothing Then
+                .SlicedHoleColor = ControlGlobalSettings.Theme.SlicedHoleColor
+                .HoleCollarColor = ControlGlobalSettings.Theme.HoleCollarColor
+                .HoleToeColor = ControlGlobalSettings.Theme.HoleToeColor
+            End If
         End With
         _renderer = renderer
         Return renderer

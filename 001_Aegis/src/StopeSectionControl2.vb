@@ -1349,7 +1349,7 @@ Public MustInherit Class StopeSectionControl2
             Me._sectionRenderer.ShowReferenceLine = True
         End If
         Me._sectionRenderer.ScaleMultipler = If(Me.DisplayBaseUnits, 1, Length.Convert(1, Length.Unit.u, Length.Unit.m))
-        Me._sectionRenderer.Font = Me._annoteFont
+        Me._sectionRenderer.Font = If(Me.ControlGlobalSettings Is Nothing, Me._annoteFont, Me.ControlGlobalSettings.Theme.ViewportTextFont)
         Me._sectionRenderer.ShowBlockModelSlice = False
         Me._sectionRenderer.BlockModel = Me._blockModel
         Me._sectionRenderer.BlockModelDisplayParameters = Me._blockModeldisplayparameters

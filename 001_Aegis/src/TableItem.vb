@@ -63,7 +63,7 @@ Public MustInherit Class TableItem
 
     Protected _base_version As Int32
 
-    Private _CURRENT_VERSION As Int32 = 2
+    Private _CURRENT_VERSION As Int32 = 3
 
 #End Region
 

@@ -7,6 +7,12 @@ Imports UUBase.Common.Core
 Public Class TimingViewControl
     Inherits Aegis.AbstractViewportControl
 
+    ''' <summary>The timing view of the timing manager, drawn by a TimingScene.</summary>
+    Public Sub New()
+        InitializeComponent()
+        SceneRenderer = New TimingScene()
+    End Sub
+
 #Region "Events"
     ''' <summary>
     ''' The sender is this control.

@@ -29,6 +29,20 @@ Partial Public Class VODComboBox
     Dim _ShowEmptyitem As Boolean
 
     ''' <summary>
+    ''' Makes the empty, custom and separator items (no parameters each; the separator shows a line), shows
+    ''' the empty and custom items as their defaults say, and joins the separator check to the selection.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+        _EmptyItem = New VODListItemObject(Nothing) With {.EmptyVODParameterName = String.Empty}
+        _CustomItem = New VODListItemObject(Nothing)
+        _SeparatorItem = New VODListItemObject(Nothing) With {.EmptyVODParameterName = New String("-"c, 20)}
+        _ShowCustomitem = True
+        _ShowEmptyitem = True
+        AddHandler SelectedIndexChanged, AddressOf OnSelectedIndexChanged
+    End Sub
+
+    ''' <summary>
     ''' Access the VODParameters instance of the current selected VODParameters listitem.
     ''' </summary>
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>

@@ -126,7 +126,7 @@ Partial Public Class VODPatternCalculatorForm
     End Sub
 
     ''' <summary>
-    ''' Each control's NumDecimalDigits is bound to a controller property. Clear runs before each
+    ''' Each control's BaseValue is bound to a controller property. Clear runs before each
     ''' Add because WinForms refuses a second binding on the same property, which lets this method
     ''' run more than once.
     ''' </summary>
@@ -161,12 +161,12 @@ Partial Public Class VODPatternCalculatorForm
         dui_min_manufactured_vod.DataBindings.Add(New Binding("BaseValue", Controller, VODPatternCalculatorController.PI_MINIMUM_DIAMETER_VOD, True, DataSourceUpdateMode.OnValidation))
         ' dui_design_re was cleared further up. Its binding is added here, and only the order
         ' differs from the others.
-        dui_design_re.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_REACTION_EXTENT, True, DataSourceUpdateMode.OnValidation))
+        dui_design_re.DataBindings.Add(New Binding("BaseValue", Controller, VODPatternCalculatorController.PI_REACTION_EXTENT, True, DataSourceUpdateMode.OnValidation))
 
         dui_max_manufactured_diameter.DataBindings.Clear()
-        dui_max_manufactured_diameter.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_IDEAL_DIAMETER, True, DataSourceUpdateMode.OnValidation))
+        dui_max_manufactured_diameter.DataBindings.Add(New Binding("BaseValue", Controller, VODPatternCalculatorController.PI_IDEAL_DIAMETER, True, DataSourceUpdateMode.OnValidation))
         dui_max_manufactured_vod.DataBindings.Clear()
-        dui_max_manufactured_vod.DataBindings.Add(New Binding("NumDecimalDigits", Controller, VODPatternCalculatorController.PI_MAXIMUM_DIAMETER_VOD, True, DataSourceUpdateMode.OnValidation))
+        dui_max_manufactured_vod.DataBindings.Add(New Binding("BaseValue", Controller, VODPatternCalculatorController.PI_MAXIMUM_DIAMETER_VOD, True, DataSourceUpdateMode.OnValidation))
     End Sub
 
     ''' <summary>

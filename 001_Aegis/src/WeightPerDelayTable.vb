@@ -19,6 +19,12 @@ Public Class WeightPerDelayTable
         MyBase.New(True)
     End Sub
 
+    ''' <summary>The table read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As System.IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
     Public Overrides Sub LaunchEditor()
         ' The editor is looked up for the header collection type and edits _headers in place.
         Dim editor As UITypeEditor = DirectCast(TypeDescriptor.GetEditor(GetType(ObservableCollectionWithElementPropertyChanged(Of PerWeightPerDelayTableHeader)), GetType(UITypeEditor)), UITypeEditor)

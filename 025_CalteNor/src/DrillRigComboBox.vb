@@ -15,7 +15,7 @@ Public Class DrillRigComboBox
 		RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(str))
 	End Sub
 	Private emptyDrill As New DrillRigListItemObject(Nothing)
-	Private _bindingList As BindingList(Of DrillRigListItemObject)
+	Private _bindingList As New BindingList(Of DrillRigListItemObject)
 	Protected _initialDrill As DrillRig
 	Public Const PI_INITIAL_EXPLOSIVE As String = "InitialDrill"
 	<DesignerSerializationVisibilityAttribute(DesignerSerializationVisibility.Hidden)> _

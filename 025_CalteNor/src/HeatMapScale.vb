@@ -15,6 +15,11 @@ Public Class HeatMapScale
     Private current_value As Double = 50 '< The current value, indicated on the scale.
     Private scale_down As Boolean = False '< True if scale dragging is in progress, otherwise false.
 
+    ''' <summary>The scale is drawn on its parent's background (the designers set a transparent BackColor).</summary>
+    Public Sub New()
+        SetStyle(ControlStyles.SupportsTransparentBackColor, True)
+    End Sub
+
     ''' <summary>
     ''' Raised after a scale value is selected (by dragging it).
     ''' </summary>

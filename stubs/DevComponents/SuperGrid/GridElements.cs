@@ -743,7 +743,11 @@ namespace DevComponents.DotNetBar.SuperGrid
                 {
                     try
                     {
-                        pd.SetValue(GridRow.DataItem, ConvertTo(value, pd.PropertyType));
+                        // The value the item already holds is not written again (a cell's render control hands each
+                        // painted value back; an item that announces every write would have the grid repaint without end).
+                        var converted = ConvertTo(value, pd.PropertyType);
+                        if (Equals(old, converted)) return;
+                        pd.SetValue(GridRow.DataItem, converted);
                     }
                     catch (Exception ex)
                     {

@@ -52,7 +52,7 @@ Public Class AddRingParametersControl
 #End Region
 #Region "StopeLayoutParameters"
     Public Const STOPE_LAYOUT_PARAMETERS_PROPERTY_IDENTIFIER As String = "StopeLayoutParameters"
-    Private m_StopeLayoutParameters As StopeLayoutParameters
+    Private m_StopeLayoutParameters As New StopeLayoutParameters
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property StopeLayoutParameters As StopeLayoutParameters
         Get

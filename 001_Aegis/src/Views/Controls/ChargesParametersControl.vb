@@ -130,7 +130,7 @@ Partial Public Class ChargesParametersControl
     End Property
 
     Public Const LOADING_PARAMETERS_PROPERTY_IDENTIFIER As String = "LoadingParameters"
-    Private _loadingParameters As LoadingParameters
+    Private _loadingParameters As New LoadingParameters
     ''' <summary>
     ''' A read/write property for the LoadingParameters
     ''' </summary>

@@ -11,6 +11,11 @@ Imports Aegis.Views
 
 Namespace Views.Controls
 Public Class RingSetParametersControl
+    Public Sub New()
+        InitializeComponent()
+        drillDirectionCombobox.EnumerationType = GetType(DrillDirection)
+    End Sub
+
     Public Enum DrillDirection
         ''' <summary>
         ''' Later members take 1 to 4 in declaration order, so inserting or reordering members

@@ -13,10 +13,12 @@ Namespace Aegis.Analysis
     ''' </summary>
     Public Class BlastAnalysisTests
 
-        Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+        Friend Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
 
         ''' <summary>A project whose blast holds the charges (2 m to 9 m) of a ring of two vertical holes 2 m apart.</summary>
-        Private Shared Function NewSettingsWithBlast(ByRef blast As Global.Aegis.Blast) As Global.Aegis.GlobalSettings
+        Friend Shared Function NewSettingsWithBlast(ByRef blast As Global.Aegis.Blast) As Global.Aegis.GlobalSettings
+            ' The windows post their workers' results to the UI thread's context, which the program's UI thread has.
+            Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
             Dim project As New AegisProject()
             Dim ringSet As New Global.Aegis.RingSet("Stope 1", Global.Aegis.RingSet.SourceType.Generated, referenceLine:=New Global.Aegis.AegisPath({New Point3(0, -1, 0), New Point3(0, 10, 0)}, Color.Black, "Drive", ""))
             project.ActiveScenario.RingSets.Add(ringSet)
@@ -38,7 +40,7 @@ Namespace Aegis.Analysis
         End Function
 
         ''' <summary>Lets the window's background work post its results back, until done says so (at most a minute).</summary>
-        Private Shared Sub WaitFor(done As Func(Of Boolean))
+        Friend Shared Sub WaitFor(done As Func(Of Boolean))
             Dim waited = Stopwatch.StartNew()
             While Not done() AndAlso waited.Elapsed.TotalSeconds < 60
                 Application.DoEvents()
@@ -47,12 +49,21 @@ Namespace Aegis.Analysis
             Assert.True(done())
         End Sub
 
-        Private Shared Sub Click(form As Form, handler As String)
+        Friend Shared Sub Click(form As Form, handler As String)
             form.GetType().GetMethod(handler, Flags).Invoke(form, {form, EventArgs.Empty})
         End Sub
 
+        ''' <summary>The field's value at its node at p.</summary>
+        Private Shared Function ValueAt(field As Global.Aegis.ScalarFieldEntity, p As Point3) As Single
+            For i = 0 To field.Data.Length - 1
+                Dim node = field.Origin + (i Mod field.URes) * field.U + ((i \ field.URes) Mod field.VRes) * field.V + (i \ (field.URes * field.VRes)) * field.W
+                If node.distanceTo(p) < 0.01 Then Return field.Data(i)
+            Next
+            Throw New ArgumentException("No node at " & p.ToString())
+        End Function
+
         ''' <summary>The break cavity computed and accepted, as Main's Blast_IsosurfaceActiveButton opens it.</summary>
-        Private Shared Sub ComputeBreakCavity(settings As Global.Aegis.GlobalSettings, blast As Global.Aegis.Blast)
+        Friend Shared Sub ComputeBreakCavity(settings As Global.Aegis.GlobalSettings, blast As Global.Aegis.Blast)
             Using viewport As New UU_CAD.CADViewportControl(), form As New Global.Aegis.IsosurfaceForm(settings, viewport, blast)
                 form.IsoDistance = 1.0
                 form.Resolution = 0.25
@@ -96,6 +107,54 @@ Namespace Aegis.Analysis
             Dim half = (cavity - 2 * (2 / 3.0 * Math.PI)) / 2
             Assert.InRange(blast.OreVolumeBroken, 0.93 * half, 1.07 * half)
             Assert.InRange(blast.HostRockVolumeBroken, 0.93 * half, 1.07 * half)
+        End Sub
+
+        ''' <summary>The energy field of a blast as Main's btn_create_field opens the window on the active blast (Klein field).</summary>
+        <Fact>
+        Public Sub EnergyFieldOfABlastFallsAwayFromItsCharges()
+            Dim blast As Global.Aegis.Blast = Nothing
+            Dim settings = NewSettingsWithBlast(blast)
+            Using viewport As New UU_CAD.CADViewportControl(), form As New Global.Aegis.CreateFieldForm2(settings, blast, viewport)
+                form.Field = Global.Aegis.CreateFieldForm2.FieldType.Klein
+                form.Resolution = 0.5
+                form.ComputeMargin = 2
+                Click(form, "ComputeButton_Click")
+                WaitFor(Function() blast.Field IsNot Nothing)
+                Click(form, "okButton_Click")
+            End Using
+            Dim field = blast.Field
+            Dim inPlane = ValueAt(field, New Point3(1, 0, 5.5))
+            Dim off = ValueAt(field, New Point3(1, 2, 5.5))
+            Assert.True(off > 0 AndAlso inPlane > 2 * off)
+            Assert.True(field.MaxValue >= inPlane)
+        End Sub
+
+        ''' <summary>
+        ''' The vibration (peak particle velocity) field of a blast: the same window with the Holmberg-Persson field,
+        ''' the coefficients of the blast's explosive and charge diameter kept from an earlier use of the window.
+        ''' </summary>
+        <Fact>
+        Public Sub VibrationFieldBetweenTwoChargesIsTheirHolmbergPerssonVelocity()
+            Dim blast As Global.Aegis.Blast = Nothing
+            Dim settings = NewSettingsWithBlast(blast)
+            ' The coefficients as the window keeps them from its last OK: ANFO in 80 mm charges.
+            settings.StringMap("CreateFieldForm2 - HolmbergCoefficients") = "1" & vbLf & "charge:80.00 ANFO 700 0.7 1.5"
+            Using viewport As New UU_CAD.CADViewportControl(), form As New Global.Aegis.CreateFieldForm2(settings, blast, viewport)
+                form.Field = Global.Aegis.CreateFieldForm2.FieldType.Holmberg
+                form.Resolution = 0.5
+                form.ComputeMargin = 2
+                Click(form, "ComputeButton_Click")
+                WaitFor(Function() blast.Field IsNot Nothing)
+                Click(form, "okButton_Click")
+            End Using
+            ' Midway between the holes at mid charge: 1 m from each 7 m column of charge.
+            Dim perMetre = blast.Charges.First().mass / 7
+            Dim sum = 0.0
+            For z = 2.0005 To 9 Step 0.001
+                sum += perMetre * 0.001 / Math.Pow(1 + (z - 5.5) ^ 2, 0.5 * 1.5 / 0.7)
+            Next
+            Dim expected = 700 * Math.Pow(sum, 0.7)
+            Assert.InRange(ValueAt(blast.Field, New Point3(1, 0, 5.5)), 0.97 * expected, 1.03 * expected)
         End Sub
 
     End Class

@@ -106,13 +106,62 @@ Namespace Aegis.DBAdmin
         End Sub
 
         <Fact>
-        Public Sub ModulusCalculatorRefusesARockThatCannotBe()
-            Dim velocities = Global.Aegis.DBAdmin.Calculators.ModulusRockCalculatorForm.WaveVelocities(2.7, 60, 0.25)
-            ' Vs² = E/2ρ(1+ν) and Vp² = 3Vs² when ν = 1/4.
-            Assert.Equal(System.Math.Sqrt(60000000000.0 / (2 * 2700 * 1.25)), velocities.Item2, 6)
-            Assert.Equal(System.Math.Sqrt(3) * velocities.Item2, velocities.Item1, 6)
-            Assert.Null(Global.Aegis.DBAdmin.Calculators.ModulusRockCalculatorForm.WaveVelocities(2.7, 60, 0.5))
-            Assert.Null(Global.Aegis.DBAdmin.Calculators.ModulusRockCalculatorForm.WaveVelocities(0, 60, 0.25))
+        Public Sub ModulusCalculatorWorksOutTheWaveVelocitiesOfTheRock()
+            Dim rock As New Rock()
+            Using calculator As New Global.Aegis.DBAdmin.Calculators.ModulusRockCalculatorForm(_global, rock)
+                calculator.Show()
+                Member(Of Global.CalteNor.Common.BindingComponents.UnitNumericDisplayTextbox)(calculator, "DensityTextbox").Value = 2.7
+                Member(Of Global.CalteNor.Common.BindingComponents.UnitNumericDisplayTextbox)(calculator, "YoungsModulusTextbox").Value = 60
+                Dim poisson = Member(Of Global.CalteNor.Common.BindingComponents.UnitNumericDisplayTextbox)(calculator, "PoissonsRatioTextbox")
+                poisson.Value = 0.25
+                poisson.Focus()
+                calculator.ValidateChildren()
+                ' Vs² = E/2ρ(1+ν) = 60 GPa / (2 · 2700 · 1.25), and Vp² = 3Vs² when ν = 1/4.
+                Assert.Equal(System.Math.Sqrt(60000000000.0 / (2 * 2700 * 1.25)), rock.SWaveVelocity, 3)
+                Assert.Equal(System.Math.Sqrt(3) * rock.SWaveVelocity, rock.PWaveVelocity, 3)
+                ' A Poisson's ratio of 1/2 describes no rock: the velocities stay.
+                Dim velocity = rock.SWaveVelocity
+                poisson.Value = 0.5
+                poisson.Focus()
+                calculator.ValidateChildren()
+                Assert.Equal(velocity, rock.SWaveVelocity)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ExplosiveCalculatorWorksOutTheExplosiveAtItsDesignDiameter()
+            Dim explosive = _repository.Explosives.Items.First(Function(x) x.VODParameters IsNot Nothing AndAlso x.ChargeDiameters.Count > 0)
+            ' A design diameter under the critical one is raised to it.
+            Using calculator As New Global.Aegis.VODPatternCalculatorForm(_global, explosive, explosive.CriticalDiameter / 2)
+                calculator.Show()
+                Application.DoEvents()
+                Assert.Equal(explosive.CriticalDiameter, calculator.Controller.DesignChargeDiameter)
+                Assert.Equal(explosive.GetVOD(explosive.CriticalDiameter), calculator.Controller.SampleVelocity)
+                Assert.True(calculator.Controller.SampleVelocity > 0)
+                ' Its VOD chart draws the explosive's curve and marks the design diameter.
+                Dim chart = Member(Of Global.Aegis.VODChart)(Member(Of Global.Aegis.ExplosiveCharts)(calculator, "chartcontrol_breaker_statistics"), "VodChart1")
+                Dim series = CType(Member(Of DevComponents.DotNetBar.Charts.ChartControl)(chart, "ChartControl1").ChartPanel.ChartContainers(0), DevComponents.DotNetBar.Charts.ChartXy).ChartSeries
+                Assert.Equal(1, series(1).SeriesPoints.Count)
+                Assert.NotEqual(0, series(3).SeriesPoints.Count)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub OutOfRangeValuesAreFlaggedWithTheEditorsMessage()
+            Using editor As New Global.Aegis.DBAdmin.Explosive.ExplosiveForm3(_global, _repository.Explosives.Items.First(), _repository.Suppliers, False, False),
+                  rockEditor As New Global.Aegis.DBAdmin.Ore.OreForm4(_global, _repository.Rocks.Items.First(), False, False)
+                editor.Show()
+                rockEditor.Show()
+                Dim density = Member(Of Global.CalteNor.DoubleUnitInput3)(editor, "dui_density")
+                density.BaseValue = 5
+                Dim jrc = Member(Of Global.CalteNor.DoubleUnitInput3)(rockEditor, "dui_jrc")
+                jrc.BaseValue = 30
+                For Each box In {density, jrc}
+                    Assert.Equal(Global.CalteNor.IDisplayErrorHighlight.State.Errors, box.DisplayState)
+                Next
+                Assert.Equal(ExplosiveValidationObject.Density_ErrorWhen_Invalid(5).MessageString, density.EndorseMessage)
+                Assert.Equal(RockValidationObject.JRC_Specific(30).MessageString, jrc.EndorseMessage)
+            End Using
         End Sub
 
         <Fact>

@@ -86,7 +86,7 @@ Namespace Aegis.Reports
 
         ''' <summary>
         ''' The main window's way with a ring-set template (Main.14, gallery item clicked): the report the template makes for
-        ''' the ring set (a ring page for each ring, with the ring menu's detonator count table) is kept with the ring set,
+        ''' the ring set (a ring page for each ring, with the ring menu's detonator count and explosive tables) is kept with the ring set,
         ''' each page is drawn as the preview draws it, and the report is written with the project and read back.
         ''' </summary>
         <Fact>
@@ -97,6 +97,7 @@ Namespace Aegis.Reports
             Dim templatePage As New Global.Aegis.ReportPage()
             templatePage.Add(New Global.Aegis.TextItem() With {.Text = "Ring {Ring} of {RingSet}", .Location = New Point(50, 50), .Size = New Size(300, 40)})
             templatePage.Add(New Global.Aegis.DetonatorCountTable(Global.Aegis.IReportItem.ItemContext.Ring) With {.Location = New Point(50, 150), .Size = New Size(300, 200)})
+            templatePage.Add(New Global.Aegis.ExplosiveTable2(Global.Aegis.IReportItem.ItemContext.Ring) With {.Location = New Point(50, 400), .Size = New Size(300, 200)})
             template.Add(templatePage)
 
             Using report As New Global.Aegis.Report(template.Clone(), ringSet)
@@ -123,7 +124,27 @@ Namespace Aegis.Reports
             Assert.Equal("Ring sheet", kept.Name)
             Using reread = kept.RehydrateReport()
                 Assert.Equal(2, reread.Count)
-                Assert.All(reread, Sub(page) Assert.Equal(Global.Aegis.IReportItem.ItemContext.Ring, page.OfType(Of Global.Aegis.DetonatorCountTable)().Single().Context))
+                Assert.All(reread.SelectMany(Function(page) page), Sub(item) Assert.Equal(Global.Aegis.IReportItem.ItemContext.Ring, item.Context))
+                Assert.All(reread, Sub(page) Assert.Equal(3, page.Count))
+            End Using
+        End Sub
+
+        ''' <summary>The items the editor's menus insert come back from the report's stream (its clone, as the editor opens it) as they went in.</summary>
+        <Fact>
+        Public Sub InsertedItemsAreReadBackFromTheReportsStream()
+            Dim types = {GetType(Global.Aegis.ArrowItem), GetType(Global.Aegis.LineReportItem), GetType(Global.Aegis.LongSectionView),
+                         GetType(Global.Aegis.ExtendedHoleTableItem), GetType(Global.Aegis.DetonatorLegLengthTable), GetType(Global.Aegis.DetonatorCountTable), GetType(Global.Aegis.DetonatorByDelayTable),
+                         GetType(Global.Aegis.DetonatorByLegLengthAndDelayTable), GetType(Global.Aegis.ExplosiveTable2), GetType(Global.Aegis.RingContext_AllCostItemsTable),
+                         GetType(Global.Aegis.RingContext_ProductTable), GetType(Global.Aegis.RingsetContext_AllCostItemsTable), GetType(Global.Aegis.RingsetContext_RingCostItemsTable),
+                         GetType(Global.Aegis.SlotContext_CostTable), GetType(Global.Aegis.SlotContext_ProductTable), GetType(Global.Aegis.SlotTableItem), GetType(Global.Aegis.WeightPerDelayTable)}
+            Dim report As New Global.Aegis.Report() With {.ID = "Items"}
+            Dim page As New Global.Aegis.ReportPage()
+            For Each t In types
+                page.Add(DirectCast(Activator.CreateInstance(t), Global.Aegis.IReportItem))
+            Next
+            report.Add(page)
+            Using copy = report.Clone()
+                Assert.Equal(types, copy.Single().Select(Function(item) item.GetType()))
             End Using
         End Sub
 

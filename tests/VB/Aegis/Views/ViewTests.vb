@@ -32,11 +32,11 @@ Namespace Aegis.Views
             Return ring
         End Function
 
-        ''' <summary>A ring set along y (reference line at x = 2, z = 1), drilled by one rig, holding rings at y = 0 and y = 3.</summary>
-        Private Shared Function NewRingSet() As AegisRingSet
-            Dim line As New Global.Aegis.AegisPath(New List(Of Point3) From {New Point3(2, -5, 1), New Point3(2, 10, 1)}, Color.Red, "RL", String.Empty)
+        ''' <summary>A ring set along y (reference line at x = 2, z = 1), drilled by one rig, holding rings at y = 0 and y = spacing.</summary>
+        Private Shared Function NewRingSet(Optional spacing As Double = 3) As AegisRingSet
+            Dim line As New Global.Aegis.AegisPath(New List(Of Point3) From {New Point3(2, -5, 1), New Point3(2, spacing + 7, 1)}, Color.Red, "RL", String.Empty)
             Dim ringSet As New AegisRingSet("Stope 1", AegisRingSet.SourceType.Generated, String.Empty, line, New DrillRig("R", "Rig", 1.8, 20, 1.6))
-            For Each y In {0.0, 3.0}
+            For Each y In {0.0, spacing}
                 Dim re As New AegisRingEntity(ringSet, NewRing("R" & ringSet.RingEntities.Count + 1, y)) With {.ReferencePoint = New Point3(2, y, 1)}
                 ringSet.RingEntities.Add(re)
             Next
@@ -128,6 +128,64 @@ Namespace Aegis.Views
         End Sub
 
         <Fact>
+        Public Sub PlanAndLongSectionFitTheWholeRingSet()
+            ' A stope 60 m long: its first and last rings both stand within the view's margins.
+            Dim ringSet = NewRingSet(60)
+            Dim inside As New RectangleF(Margin - 1, Margin - 1, Size - 2 * Margin + 2, Size - 2 * Margin + 2)
+            For Each view In {Global.Aegis.StopeLayoutControl.ViewType.PlanView, Global.Aegis.StopeLayoutControl.ViewType.LongSection}
+                Dim section = Fit(New Global.Aegis.StopeRenderer2D(Global.Aegis.RingsetExtensions.GetPlaneFromElevationOffset(ringSet, 1, view, 0), ringSet.RingEntities))
+                For Each re In ringSet.RingEntities
+                    Dim p = ScreenOf(section, re.ReferencePoint)
+                    Assert.True(inside.Contains(p), view.ToString() & " " & p.ToString())
+                    Assert.Same(re, section.GetRingNearest(CInt(p.X), CInt(p.Y)))
+                Next
+            Next
+        End Sub
+
+        <Fact>
+        Public Sub PrimersAreDrawnAtTheRingSetsPrimerScaleAndHiddenWithTheirSetting()
+            Dim ringSet = NewRingSet()
+            ' A new ring set's settings as a fresh install gives them (not those a saved user settings file holds).
+            ringSet.DisplaySettings = Global.Aegis.RingSetDisplaySettings.DefaultValue()
+            Dim settings As New Global.Aegis.GlobalSettings()
+            settings.ActiveProject.ActiveScenario.RingSets.Add(ringSet)
+            settings.InteractionObject.ActiveStope = ringSet
+            Dim view = RingView(ringSet.RingEntities(0))
+            view.RendererDisplaySettings = New Global.Aegis.RingRendererDisplaySettingsCoordinator(settings).RendererDisplaySettings
+            Dim primer = ringSet.RingEntities(0).Ring.Holes(1).Charges(0).primingPoints(0)
+            Dim p = ScreenOf(view, primer.Position)
+            Dim shown = Draw(view).GetPixel(CInt(p.X), CInt(p.Y))
+            view.ShowPrimers = False
+            Dim hidden = Draw(view).GetPixel(CInt(p.X), CInt(p.Y))
+            Assert.NotEqual(shown.ToArgb(), hidden.ToArgb())
+            Assert.Null(view.GetPrimerNearest(p.X, p.Y))
+        End Sub
+
+        <Fact>
+        Public Sub PlanViewHidesTheRingMarkersWhenTheRingSetsPlanSettingsSaySo()
+            Dim ringSet = NewRingSet()
+            Dim settings As New Global.Aegis.GlobalSettings()
+            settings.ActiveProject.ActiveScenario.RingSets.Add(ringSet)
+            settings.InteractionObject.ActiveStope = ringSet
+            Using view As New Global.Aegis.StopeLayoutControl(settings, Nothing, Nothing, Global.Aegis.StopeLayoutControl.ViewType.PlanView) With {.Size = New Size(Size, Size)}
+                Dim paint = Function()
+                                Dim bmp As New Bitmap(Size, Size)
+                                view.DrawToBitmap(bmp, New Rectangle(0, 0, Size, Size))
+                                Return bmp
+                            End Function
+                Dim withMarkers = paint()
+                ' The ring at y = 3 (not the selected one): its marker runs along the hole collars.
+                Dim marker = view.Renderer.Viewport.Model2DToScreen(view.Renderer.To2d(ringSet.RingEntities(1).Ring.Holes(0).Collar))
+                ringSet.DisplaySettings.PlanViewDisplaySettings.RingMarkerLineSettings.ShowRingMarkerLines = False
+                Dim withoutMarkers = paint()
+                Dim colourAt = Function(bmp As Bitmap) bmp.GetPixel(CInt(marker.X) + 3, CInt(marker.Y)).ToArgb()
+                Assert.NotEqual(colourAt(withMarkers), colourAt(withoutMarkers))
+                ' The ring is still picked where its marker stood.
+                Assert.Same(ringSet.RingEntities(1), view.Renderer.GetRingNearest(CInt(marker.X) + 3, CInt(marker.Y)))
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub RingViewSettingChangedOnTheRingSetReachesTheView()
             Dim ringSet = NewRingSet()
             Dim settings As New Global.Aegis.GlobalSettings()
@@ -148,6 +206,27 @@ Namespace Aegis.Views
             ringSet.DisplaySettings.RingViewDisplaySettings.GridDisplaySettings.ShowGridLines = True
             Dim withGrid = Draw(view)
             Assert.True(CountDifferentPixels(withGrid, withoutGrid) > 0)
+        End Sub
+
+        <Fact>
+        Public Sub GridStepTypedInTheGridDisplaySectionIsDrawnInTheRingView()
+            Dim ringSet = NewRingSet()
+            Dim settings As New Global.Aegis.GlobalSettings()
+            settings.ActiveProject.ActiveScenario.RingSets.Add(ringSet)
+            settings.InteractionObject.ActiveStope = ringSet
+            Dim view = RingView(ringSet.RingEntities(0))
+            view.RendererDisplaySettings = New Global.Aegis.RingRendererDisplaySettingsCoordinator(settings).RendererDisplaySettings
+            Dim before = Draw(view)
+            Dim grid = ringSet.DisplaySettings.RingViewDisplaySettings.GridDisplaySettings
+            ' The grid's page of the ring view's display settings, on its form: its first axis is X.
+            Using host As New Form(), section As New Global.Aegis.AxisDisplaySettingsSection(settings, grid)
+                host.Controls.Add(section)
+                host.Show()
+                DirectCast(section.Controls.Find("check_automatic_step_size", True).First(), DevComponents.DotNetBar.Controls.CheckBoxX).Checked = False
+                DirectCast(section.Controls.Find("lcwu_major_step", True).First(), Global.CalteNor.LengthControlWithUnit).BaseValue = 2
+            End Using
+            Assert.Equal(2.0, view.RendererDisplaySettings.GridDisplaySettings.XAxisDisplaySettings.MajorStep)
+            Assert.True(CountDifferentPixels(before, Draw(view)) > 0)
         End Sub
 
         <Fact>

@@ -7,8 +7,6 @@ Imports UUBase.Data.Core.Files
 
 Namespace Aegis.DBAdmin
 
-    ' Waits (named .pending.vb): the explosive editor's charts make their series only when their units change, which
-    ' its designer never does, and its VOD combo box has no constructor that makes its empty and custom items.
     Partial Public Class DBAdminTests
 
         <Fact>
