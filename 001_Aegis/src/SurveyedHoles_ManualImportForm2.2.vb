@@ -41,6 +41,12 @@ Partial Public Class SurveyedHoles_ManualImportForm2
         _lengthHolePool = New List(Of AegisMesh)
         _rotationHoleMeshPool = New List(Of AegisMesh)
         _collarAndLengthHolePool = New List(Of AegisMesh)
+        ' The choices OK and the colour pickers keep in the settings' string map, under the window's name
+        ' (as the isosurface windows keep theirs).
+        _plannedHoleColorStringKey = Name & ".PlannedHoleColor"
+        _surveyedHoleColorStringKey = Name & ".SurveyedHoleColor"
+        _chargingStringMapID = Name & "." & NameOf(SurveyedHoles_ManualImport_Controller.CopyCharges)
+        _chargePositionsStringMapID = Name & "." & NameOf(SurveyedHoles_ManualImport_Controller.ChargePositions)
         Controller.GlobalSettings = globalSettings
         HoleLayoutControl1.ControlGlobalSettings = globalSettings
         populate_scenarioslist()

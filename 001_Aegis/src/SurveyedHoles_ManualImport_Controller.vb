@@ -310,8 +310,8 @@ Public Class SurveyedHoles_ManualImport_Controller
             Dim prop As String = e.PropertyDescriptor.DisplayName
 
             Select Case prop
-                Case "New Toe X", "New Toe Y", "New Toe Z", "New Length",
-                     "New Collar Z", "New Collar X", "New Collar Y", "New Rotation"
+                Case BindingEntry.NEW_TOEX_PROPERTY_IDENTIFIER, BindingEntry.NEW_TOEY_PROPERTY_IDENTIFIER, BindingEntry.NEW_TOEZ_PROPERTY_IDENTIFIER, BindingEntry.NEW_LENGTH_PROPERTY_IDENTIFIER,
+                     BindingEntry.NEW_COLLARZ_PROPERTY_IDENTIFIER, BindingEntry.NEW_COLLARX_PROPERTY_IDENTIFIER, BindingEntry.NEW_COLLARY_PROPERTY_IDENTIFIER, BindingEntry.NEW_ROTATION_PROPERTY_IDENTIFIER
                     ModifyRingSet(Be)
                     OnRowDataUpdated()
                 Case Else

@@ -15,10 +15,37 @@ Namespace Aegis.Analysis
 
         Friend Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
 
+        ''' <summary>
+        ''' The test thread as the windows' UI thread: what their workers post or send back waits in a queue
+        ''' that WaitFor runs on it. (Mono's WindowsFormsSynchronizationContext hands posts to the thread that
+        ''' first made one, which need not be this one when tests run side by side.)
+        ''' </summary>
+        Private NotInheritable Class TestThreadContext
+            Inherits Threading.SynchronizationContext
+
+            Friend ReadOnly Queue As New Concurrent.ConcurrentQueue(Of Action)
+
+            Public Overrides Sub Post(d As Threading.SendOrPostCallback, state As Object)
+                Queue.Enqueue(Sub() d(state))
+            End Sub
+
+            Public Overrides Sub Send(d As Threading.SendOrPostCallback, state As Object)
+                Using done As New Threading.ManualResetEventSlim()
+                    Queue.Enqueue(Sub()
+                                      Try
+                                          d(state)
+                                      Finally
+                                          done.Set()
+                                      End Try
+                                  End Sub)
+                    done.Wait()
+                End Using
+            End Sub
+
+        End Class
+
         ''' <summary>A project whose blast holds the charges (2 m to 9 m) of a ring of two vertical holes 2 m apart.</summary>
         Friend Shared Function NewSettingsWithBlast(ByRef blast As Global.Aegis.Blast) As Global.Aegis.GlobalSettings
-            ' The windows post their workers' results to the UI thread's context, which the program's UI thread has.
-            Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
             Dim project As New AegisProject()
             Dim ringSet As New Global.Aegis.RingSet("Stope 1", Global.Aegis.RingSet.SourceType.Generated, referenceLine:=New Global.Aegis.AegisPath({New Point3(0, -1, 0), New Point3(0, 10, 0)}, Color.Black, "Drive", ""))
             project.ActiveScenario.RingSets.Add(ringSet)
@@ -42,14 +69,30 @@ Namespace Aegis.Analysis
         ''' <summary>Lets the window's background work post its results back, until done says so (at most a minute).</summary>
         Friend Shared Sub WaitFor(done As Func(Of Boolean))
             Dim waited = Stopwatch.StartNew()
+            Dim queue = UIThread.Queue
             While Not done() AndAlso waited.Elapsed.TotalSeconds < 60
+                Dim work As Action = Nothing
+                While queue.TryDequeue(work)
+                    work()
+                End While
                 Application.DoEvents()
                 Threading.Thread.Sleep(20)
             End While
             Assert.True(done())
         End Sub
 
+        <ThreadStatic> Private Shared _uiThread As TestThreadContext
+
+        Private Shared ReadOnly Property UIThread As TestThreadContext
+            Get
+                If _uiThread Is Nothing Then _uiThread = New TestThreadContext()
+                Return _uiThread
+            End Get
+        End Property
+
+        ''' <summary>A handler of the window run on the test thread as its UI thread (a window made since may have put in its own context).</summary>
         Friend Shared Sub Click(form As Form, handler As String)
+            Threading.SynchronizationContext.SetSynchronizationContext(UIThread)
             form.GetType().GetMethod(handler, Flags).Invoke(form, {form, EventArgs.Empty})
         End Sub
 

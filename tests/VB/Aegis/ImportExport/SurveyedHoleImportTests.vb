@@ -32,17 +32,19 @@ Namespace Aegis.ImportExport
             Return file
         End Function
 
-        ''' <summary>Settings whose project's active ring set holds ring R1 of three vertical holes 10 m long.</summary>
+        ''' <summary>Settings whose project's active ring set (with its drill rig) holds ring R1 of three vertical holes 10 m long.</summary>
         Private Shared Function NewSettings() As Global.Aegis.GlobalSettings
             Dim project As New AegisProject()
-            Dim ringSet As New Global.Aegis.RingSet("Stope 1", Global.Aegis.RingSet.SourceType.Generated, referenceLine:=New Global.Aegis.AegisPath({New Point3(0, -1, 0), New Point3(0, 10, 0)}, Color.Black, "Drive", ""))
+            Dim ringSet As New Global.Aegis.RingSet("Stope 1", Global.Aegis.RingSet.SourceType.Generated, String.Empty, New Global.Aegis.AegisPath({New Point3(0, -1, 0), New Point3(0, 10, 0)}, Color.Black, "Drive", ""), New DrillRig("R", "Rig", 1.8, 20, 1.6))
             project.ActiveScenario.RingSets.Add(ringSet)
             Dim ring As New Ring("R1") With {.plane = New Plane3(New Point3(0, 0, 0), New Vector3(0, 1, 0))}
             For i As Integer = 0 To 2
                 ring.Holes.Add(New Hole("H" & (i + 1), New Polyline({New Point3(i * 2.0, 0, 0), New Point3(i * 2.0, 0, 10)}), 0.045))
             Next
             ring.PivotPoints.Add(New Point3(2, 0, -1.5))
-            Call New Global.Aegis.AddRingsToRingsetCommand({New Global.Aegis.RingEntity(ringSet, ring)}, ringSet).Execute()
+            Dim entity As New Global.Aegis.RingEntity(ringSet, ring) With {
+                .LoadingParameters = New Global.UUBase.RingGeneration.LoadingParameters(), .PrimingParameters = New Global.UUBase.RingGeneration.PrimingParameters()}
+            Call New Global.Aegis.AddRingsToRingsetCommand({entity}, ringSet).Execute()
             project.ActiveScenario.ActiveRingSet = ringSet
             Return New Global.Aegis.GlobalSettings() With {.ActiveProject = project}
         End Function
@@ -76,10 +78,10 @@ Namespace Aegis.ImportExport
             Dim settings = NewSettings()
             Dim file = SurveyFile("R1,H1,0,0,0", "R1,H1,zero,0,10")
             Dim shown As New List(Of String)
-            ' The message box is modal: a timer of the same thread notes and closes it.
+            ' The message box is modal, owned by the window: a timer of the same thread notes and closes it.
             Using form As New Global.Aegis.SurveyedHoles_FileImportForm2(settings), timer As New Timer() With {.Interval = 50}
                 AddHandler timer.Tick, Sub()
-                                           For Each box In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot form).ToList()
+                                           For Each box In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Owner Is form).ToList()
                                                shown.Add(box.GetType().Name)
                                                box.Close()
                                            Next
@@ -90,6 +92,23 @@ Namespace Aegis.ImportExport
                 Assert.Empty(form.Filenames)
             End Using
             Assert.Contains(shown, Function(name) name.Contains("MessageBox"))
+        End Sub
+
+        ''' <summary>The manual import (the main window's "Manual Import" command, for the active ring set): a hole's drilled length typed in.</summary>
+        <Fact>
+        Public Sub ManuallyEnteredLengthLandsInANewScenarioOfTheProject()
+            Dim settings = NewSettings()
+            Dim project = settings.ActiveProject
+            Using form As New Global.Aegis.SurveyedHoles_ManualImportForm2(settings, project.ActiveScenario.ActiveRingSet)
+                form.GetType().GetMethod("SurveyedHoles_ManualImportForm_Shown", Flags).Invoke(form, {form, EventArgs.Empty})
+                form.Controller.EntryType = Global.Aegis.SurveyedHoles_ManualImportForm2.EntryType.Length
+                form.Controller.Rows.Single(Function(r) r.HoleName = "H2").NewLength = 8
+                form.GetType().GetMethod("OkButton_Click", Flags).Invoke(form, {form, EventArgs.Empty})
+            End Using
+            Assert.Equal(2, project.Scenarios.Count)
+            Dim hole = project.Scenarios.Last().RingSets.Single().RingEntities.Single().Ring.Holes.Single(Function(h) h.Id = "H2")
+            Assert.True(hole.IsSurveyed)
+            Assert.True(hole.Toe.EffectivelyEquals(New Point3(2, 0, 8), 0.000001))
         End Sub
 
     End Class
