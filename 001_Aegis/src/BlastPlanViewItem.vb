@@ -602,6 +602,19 @@ Public Class BlastPlanViewItem
     Protected _TimingTextOffset As Point
     Protected _ShowDelayType As TableSortOptions.RingDelayTypeFilter
 #End Region
+
+    ''' <summary>A view with the fonts the ring view's grid labels take; its settings are those of a new view.</summary>
+    Public Sub New()
+        _HoleLabelFont = New Drawing.Font(My.Resources.UI_Strings.font_MS_Shell_Dlg, 10)
+        _TimingTextFont = _HoleLabelFont
+    End Sub
+
+    ''' <summary>The view read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
     ''' <summary>
     ''' Reads the block that writeToStream writes after the base class data. Fields must be read in
     ''' exactly the order they were written. Each srVersion branch only adds fields after the ones

@@ -17,7 +17,8 @@ Partial Public Class Main
     Implements ComponentModel.INotifyPropertyChanged
 
     Private _local_settings As GlobalSettings
-    Private _controls_enabled As Boolean
+    ''' <summary>The controls start enabled, as InitializeComponent creates them, so that disabling them (DisableAegis at the start) takes effect.</summary>
+    Private _controls_enabled As Boolean = True
     Private _disabled_bar_items As New Dictionary(Of DevComponents.DotNetBar.BaseItem, Boolean)
     Private _child As ChildFormSuperClass
     Private _analyzer_options As AnalyzerOptionsManager

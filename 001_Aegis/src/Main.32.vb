@@ -70,4 +70,19 @@ Partial Public Class Main
         Await AegisLicenseManager.ClientServerLicenseManager.ContactSupport()
     End Sub
 
+    ''' <summary>Gives every borrowed licence back to the server: the licence is checked in, as the user's check-out does.</summary>
+    Private Async Sub btn_unlock_all_Click(sender As Object, e As EventArgs) Handles btn_unlock_all.Click
+        Await AegisLicenseManager.ClientServerLicenseManager.CheckInAegisLicense(True)
+    End Sub
+
+    ''' <summary>Borrows the designer licence through the licensing wizard's check-out, as the Connect button does.</summary>
+    Private Sub btn_borrow_designer_Click(sender As Object, e As EventArgs) Handles btn_borrow_designer.Click
+        CompleteLicenseManagerSetup(True, True)
+    End Sub
+
+    ''' <summary>Opens the program's help, as the Help tab's topics button does.</summary>
+    Private Sub btn_licensing_help_Click(sender As Object, e As EventArgs) Handles btn_licensing_help.Click
+        AegisHelp.ShowHelp()
+    End Sub
+
 End Class

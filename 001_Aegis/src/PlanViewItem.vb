@@ -960,7 +960,21 @@ Public Class PlanViewItem
     ''' Maps a release version to this item's stream version. Key 1000 is used for the check on
     ''' read.
     ''' </summary>
-    Private ReadOnly _versionMapping As Dictionary(Of Integer, Integer)
+    Private ReadOnly _versionMapping As New Dictionary(Of Integer, Integer) From {{71, 34}} ' maps release version to file version
+
+    ''' <summary>A view with the fonts the ring view's grid labels take; its settings are those of a new view.</summary>
+    Public Sub New()
+        _HoleLabelFont = New Font(My.Resources.UI_Strings.font_MS_Shell_Dlg, 10)
+        _PivotFont = _HoleLabelFont
+        _TimingTextFont = _HoleLabelFont
+        InitializeHandlers()
+    End Sub
+
+    ''' <summary>The view read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
 
     Private Sub SetupAdjacentRings()
         ' This needs both a renderer and a scenario. The search uses the renderer's plane, so it

@@ -228,7 +228,7 @@ Partial Public Class ReportEditor
         report_editor.InsertionType = GetType(Aegis.RingsetContext_AllCostItemsTable)
     End Sub
 
-    Private Sub RingTotalCosts_Click(sender As Object, e As EventArgs)
+    Private Sub RingTotalCosts_Click(sender As Object, e As EventArgs) Handles mi_ring_costs.Click
         report_editor.InsertionType = GetType(Aegis.RingContext_AllCostItemsTable)
     End Sub
 
@@ -243,7 +243,7 @@ Partial Public Class ReportEditor
         report_editor.InsertionType = GetType(Aegis.SlotTableItem)
     End Sub
 
-    Private Sub BlastDetonatorCosts_Click(sender As Object, e As EventArgs)
+    Private Sub BlastDetonatorCosts_Click(sender As Object, e As EventArgs) Handles mi_blast_detonator_costs.Click
         report_editor.InsertionParameter = 2
         report_editor.InsertionType = GetType(Aegis.BlastContext_ProductTable)
     End Sub
@@ -254,7 +254,7 @@ Partial Public Class ReportEditor
         report_editor.InsertionType = GetType(Aegis.BlastContext_ProductTable)
     End Sub
 
-    Private Sub ScenarioBlastCosts_Click(sender As Object, e As EventArgs)
+    Private Sub ScenarioBlastCosts_Click(sender As Object, e As EventArgs) Handles mi_scenario_blast_costs.Click
         report_editor.InsertionType = GetType(Aegis.ScenarioContext_BlastCostsItemsTable)
     End Sub
 
@@ -263,7 +263,7 @@ Partial Public Class ReportEditor
         report_editor.InsertionType = GetType(Aegis.ScenarioContext_RingCostItemsTable)
     End Sub
 
-    Private Sub ScenarioRingSetCosts_Click(sender As Object, e As EventArgs)
+    Private Sub ScenarioRingSetCosts_Click(sender As Object, e As EventArgs) Handles mi_scenario_ring_costs_summary.Click
         report_editor.InsertionType = GetType(Aegis.ScenarioContext_RingsetCostsItemsTable)
     End Sub
 
@@ -271,7 +271,7 @@ Partial Public Class ReportEditor
         report_editor.InsertionType = GetType(Aegis.RingContext_HoleCostItemsTable)
     End Sub
 
-    Private Sub SlotCosts_Click(sender As Object, e As EventArgs)
+    Private Sub SlotCosts_Click(sender As Object, e As EventArgs) Handles mi_slot_costs.Click
         report_editor.InsertionType = GetType(Aegis.SlotContext_CostTable)
     End Sub
 
@@ -279,7 +279,7 @@ Partial Public Class ReportEditor
         report_editor.InsertionType = GetType(Aegis.RingsetContext_RingCostItemsTable)
     End Sub
 
-    Private Sub SlotDetonatorCosts_Click(sender As Object, e As EventArgs)
+    Private Sub SlotDetonatorCosts_Click(sender As Object, e As EventArgs) Handles mi_slot_detonator_costs.Click
         Me.report_editor.InsertionParameter = 2
         report_editor.InsertionType = GetType(Aegis.SlotTableItem)
     End Sub
@@ -338,7 +338,7 @@ Partial Public Class ReportEditor
     ''' The three comparison handlers share one item class, RingSetConsumableComparisonTableItem,
     ''' and differ only in the parameter: 3, 2 or 1.
     ''' </summary>
-    Private Sub ProjectCompareExplosiveCosts_Click(sender As Object, e As EventArgs)
+    Private Sub ProjectCompareExplosiveCosts_Click(sender As Object, e As EventArgs) Handles mi_project_compare_explosive_costs.Click
         report_editor.InsertionParameter = 3
         report_editor.InsertionType = GetType(Aegis.ProjectContext_CompareProductTable)
     End Sub
@@ -392,7 +392,7 @@ Partial Public Class ReportEditor
         report_editor.InsertionType = GetType(Aegis.RingTableItem)
     End Sub
 
-    Private Sub RingTableSegment1_Click(sender As Object, e As EventArgs)
+    Private Sub RingTableSegment1_Click(sender As Object, e As EventArgs) Handles MenuItem19.Click
         Me.report_editor.InsertionParameter = 1
         report_editor.InsertionType = GetType(Aegis.RingTableItem)
     End Sub
@@ -417,8 +417,8 @@ Partial Public Class ReportEditor
         report_editor.InsertionType = GetType(Aegis.DetonatorCountTable)
     End Sub
 
-    Private Sub DetonatorByDelayTable_Click(sender As Object, e As EventArgs) Handles MenuItem8.Click, MenuItem9.Click
-        report_editor.InsertionParameter = If(sender Is MenuItem8, IReportItem.ItemContext.RingSet, IReportItem.ItemContext.Blast)
+    Private Sub DetonatorByDelayTable_Click(sender As Object, e As EventArgs) Handles MenuItem7.Click, MenuItem8.Click, MenuItem9.Click
+        report_editor.InsertionParameter = If(sender Is MenuItem7, IReportItem.ItemContext.Ring, If(sender Is MenuItem8, IReportItem.ItemContext.RingSet, IReportItem.ItemContext.Blast))
         report_editor.InsertionType = GetType(Aegis.DetonatorByDelayTable)
     End Sub
 

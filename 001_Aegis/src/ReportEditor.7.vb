@@ -267,7 +267,7 @@ Partial Public Class ReportEditor
         report_editor.paste(False)
     End Sub
 
-    Private Sub paste_multiple(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub paste_multiple(ByVal a As Object, ByVal b As EventArgs) Handles btn_clipboard_paste_multiple.Click
         report_editor.pasteMultiple(Me)
     End Sub
 
@@ -275,7 +275,7 @@ Partial Public Class ReportEditor
         report_editor.copy()
     End Sub
 
-    Private Sub cut(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub cut(ByVal a As Object, ByVal b As EventArgs) Handles btn_clipboard_cut.Click
 
 
         report_editor.cut()
@@ -286,7 +286,7 @@ Partial Public Class ReportEditor
         report_editor.DeleteSelection()
     End Sub
 
-    Private Sub delete_report_page(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub delete_report_page(ByVal a As Object, ByVal b As EventArgs) Handles btn_page_delete.Click
 
         Dim page As ReportPage
         Dim index As Integer
@@ -364,7 +364,7 @@ Partial Public Class ReportEditor
 
     End Sub
 
-    Private Sub showExpressionEditor(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub showExpressionEditor(ByVal a As Object, ByVal b As EventArgs) Handles btn_hole_expansion_expression.Click
 
         Dim d As ExpansionExpressionBuilder
         Dim p As HoleTableItem
@@ -407,7 +407,7 @@ Partial Public Class ReportEditor
 
     End Sub
 
-    Private Sub report_portrait(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub report_portrait(ByVal a As Object, ByVal b As EventArgs) Handles btn_print_orientation_portrait.Click
 
         printer.Landscape = False
 
@@ -425,15 +425,15 @@ Partial Public Class ReportEditor
         report_editor.SendSelectionToBack()
     End Sub
 
-    Private Sub bring_selection_forward(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub bring_selection_forward(ByVal a As Object, ByVal b As EventArgs) Handles mi_arrange_forward.Click
         report_editor.bringSelectionForward()
     End Sub
 
-    Private Sub bring_selection_backward(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub bring_selection_backward(ByVal a As Object, ByVal b As EventArgs) Handles mi_arrange_backward.Click
         report_editor.SendSelectionBackward()
     End Sub
 
-    Private Sub select_previous_report_page(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub select_previous_report_page(ByVal a As Object, ByVal b As EventArgs) Handles btn_preivous_page.Click
         ' Bounds are not checked here. sync_printer_controls disables the buttons at the ends of
         ' the range.
         printer.TemplateIndex -= 1
@@ -455,7 +455,7 @@ Partial Public Class ReportEditor
     ''' Inserts a new page directly after the selected page. In an empty report the page is simply
     ''' added.
     ''' </summary>
-    Private Sub add_page(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub add_page(ByVal a As Object, ByVal b As EventArgs) Handles btn_page_add.Click
 
         Dim p As ReportPage
         Dim index As Integer

@@ -86,13 +86,13 @@ Partial Public Class ReportEditor
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
-    Private Sub mi_item_blast_long_table_click(sender As Object, e As EventArgs)
+    Private Sub mi_item_blast_long_table_click(sender As Object, e As EventArgs) Handles mi_scenario_blast_summary.Click
 #Enable Warning IDE1006 ' Benennungsstile
         report_editor.InsertionType = GetType(BlastSummaryTableItem)
     End Sub
 
 #Disable Warning IDE1006 ' Benennungsstile
-    Private Sub mi_item_blast_note_click(sender As Object, e As EventArgs)
+    Private Sub mi_item_blast_note_click(sender As Object, e As EventArgs) Handles mi_item_rectangle.Click
 #Enable Warning IDE1006 ' Benennungsstile
         report_editor.InsertionType = GetType(RectangleItem)
     End Sub

@@ -70,7 +70,7 @@ Partial Public Class ReportEditor
         report_editor.InsertionParameter = 1
     End Sub
 
-    Private Sub mi_ringset_technical_data_Click(sender As Object, e As EventArgs)
+    Private Sub mi_ringset_technical_data_Click(sender As Object, e As EventArgs) Handles mi_ringset_properties.Click
         report_editor.InsertionType = GetType(RingSetPropertiesItem)
     End Sub
 
@@ -151,11 +151,11 @@ Partial Public Class ReportEditor
         mi_help_editor.RaiseClick()
     End Sub
 
-    Private Sub m_btn_help_basic_parts_Click(sender As Object, e As EventArgs)
+    Private Sub m_btn_help_basic_parts_Click(sender As Object, e As EventArgs) Handles mi_help_editor.Click
         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_REPORT_EDITOR_WINDOW___BASIC_PARTS)
     End Sub
 
-    Private Sub m_btn_report_items_Click(sender As Object, e As EventArgs)
+    Private Sub m_btn_report_items_Click(sender As Object, e As EventArgs) Handles mi_help_items.Click
         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_REPORT_ITEMS)
     End Sub
 

@@ -16,6 +16,14 @@ Partial Public Class RingSetRingViewItem
 #End Region
 
 #Region "Properties"
+ Public Sub New()
+ End Sub
+
+ ''' <summary>The view read from the stream (as the report page reads its items).</summary>
+ Public Sub New(ByVal inputStream As Stream)
+   MyBase.New(inputStream)
+ End Sub
+
  Public Property RingIndex As Integer?
    Get
      Return _ringIndex

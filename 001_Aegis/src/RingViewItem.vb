@@ -1919,6 +1919,99 @@ Public Class RingViewItem
     End Sub
 
 #Region "Persistance"
+    ''' <summary>A ring view with the main window's default light-table, overlay and drill-rig styles, full-size holes and charges, and the fonts of its grid labels.</summary>
+    Public Sub New()
+        _lightTableRingsAheadLineStyle = New LineStyle2(Color.LightGray, 1.0!, Drawing2D.DashStyle.Solid)
+        _lightTableRingsBehindLineStyle = New LineStyle2(Color.LightGray, 1.0!, Drawing2D.DashStyle.Solid)
+        _lightTableRingsAheadLineStyle_Charges = New LineStyle2(Color.LightGray, 1.0!, Drawing2D.DashStyle.Solid)
+        _lightTableRingsBehindLineStyle_Charges = New LineStyle2(Color.LightGray, 1.0!, Drawing2D.DashStyle.Solid)
+        _planOverlayLineStyle = New HoleOverlaySettings().OverlayLineStyle
+        DrillRigBoundingBoxStyle = New LineStyle2(Color.Gray, 1.0!, Drawing2D.DashStyle.Solid)
+        _HoleScale = 1.0! : _ChargeScale = 1.0! : _surveyedHoleScale = 1.0!
+        _HoleLengthAndAngleFont = New Font(My.Resources.UI_Strings.font_MS_Shell_Dlg, 10)
+        _PivotDimensionFont = _HoleLengthAndAngleFont
+        _timingFont = _HoleLengthAndAngleFont
+        InitializeHandlers()
+    End Sub
+
+    ''' <summary>The view read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As System.IO.Stream)
+        ReadFromStream(inputStream)
+        InitializeHandlers()
+    End Sub
+
+    ''' <summary>Reads what writeToStream writes, in its order (the pivot values before the light table are held again in the display settings).</summary>
+    Public Overrides Sub ReadFromStream(ByVal inputStream As System.IO.Stream)
+        MyBase.ReadFromStream(inputStream)
+        Dim reader As New System.IO.BinaryReader(inputStream)
+        VersionHelpers.CheckVersion(SAVE_VIEW_VERSION, reader.ReadInt32(), Me.GetType.Name)
+        _ChargeScale = reader.ReadSingle()
+        _showPrimers = reader.ReadBoolean()
+        _showHoles = reader.ReadBoolean()
+        _showCharges = reader.ReadBoolean()
+        _ScaleUnits = CType(reader.ReadInt32(), UnitType)
+        _ShowScale = reader.ReadBoolean()
+        _FlipView = reader.ReadBoolean()
+        reader.ReadBoolean()
+        _ShowReferencePoint = reader.ReadBoolean()
+        _HoleScale = reader.ReadSingle()
+        _HoleLineColor = reader.ReadColor()
+        _HoleLineStyle = CType(reader.ReadInt32(), Drawing2D.DashStyle)
+        reader.ReadBoolean() : reader.ReadColor() : reader.ReadInt32()
+        _ReferenceLineLengthAbove = reader.ReadSingle()
+        _ReferenceLineLengthBelow = reader.ReadSingle()
+        _ShowHorizontalReferenceLine = reader.ReadBoolean()
+        reader.ReadBoolean()
+        Dim lightTable As New LightTableSettings(inputStream)
+        _showLightTable = lightTable.ShowLightTableHoles
+        _LightTableRingsAhead = lightTable.LightTableRingsAhead
+        _lightTableRingsAheadLineStyle = lightTable.LightTableRingsAheadLineStyle
+        _LightTableRingsBehind = lightTable.LightTableRingsBehind
+        _lightTableRingsBehindLineStyle = lightTable.LightTableRingsBehindLineStyle
+        _LightTableRingsAheadCharges = lightTable.LightTableRingsAheadForCharges
+        _lightTableRingsAheadLineStyle_Charges = lightTable.LightTableRingsAheadChargesLineStyle
+        _LightTableRingsBehind_Charges = lightTable.LightTableRingsBehindForCharges
+        _lightTableRingsBehindLineStyle_Charges = lightTable.LightTableRingsBehindChargesLineStyle
+        reader.ReadBoolean()
+        Dim holeOverlay As New HoleOverlaySettings(inputStream)
+        _ShowPlanOverlay = holeOverlay.ShowHoleOverlay
+        _planOverlayLineStyle = holeOverlay.OverlayLineStyle
+        _ShowSlotBG = reader.ReadBoolean()
+        _outOfPlaneSlotHolesStyle = CType(reader.ReadInt32(), Drawing2D.DashStyle)
+        _showSurveyedHoles = reader.ReadBoolean()
+        _surveyedHoleScale = reader.ReadSingle()
+        _SurveyedHoleLineStyle = CType(reader.ReadInt32(), Drawing2D.DashStyle)
+        _SurveyedHoleLineColor = reader.ReadColor()
+        _showHoleLengths = reader.ReadBoolean()
+        _HoleLengthAndAngleFont = reader.ReadFont()
+        _HoleLengthAndAngleTextAlignment = CType(reader.ReadInt32(), GDIHelper.TextAlignmentOptions)
+        _HoleLengthAndAngleTextOffset = reader.ReadSingle()
+        _Units = CType(reader.ReadInt32(), UnitType)
+        _holeLengthRoundingPrecision = reader.ReadInt32()
+        _TextBackgroundTransparent = reader.ReadBoolean()
+        _showHoleAngles = reader.ReadBoolean()
+        _holeAngleRoundingPrecision = reader.ReadInt32()
+        _FlipView = reader.ReadBoolean()
+        _showPivotPointDimensions = reader.ReadBoolean()
+        _PivotEndCapSize = reader.ReadSingle()
+        _PivotDimensionColor = reader.ReadColor()
+        _PivotDimensionFont = reader.ReadFont()
+        _PivotPointDimensionTextOffset = reader.ReadSingle()
+        _IsViewCenteredOnRing = reader.ReadBoolean()
+        _timingOffset = reader.ReadPoint()
+        _timingFont = reader.ReadFont()
+        _timingPosition = CType(reader.ReadInt32(), TablePositionOptions.TimingPositioning)
+        _DistanceAlongBorehole = reader.ReadSingle()
+        _ShowDelayType = CType(reader.ReadInt32(), TableSortOptions.RingDelayTypeFilter)
+        _ShowDrillRigBoundingBox = reader.ReadBoolean()
+        DrillRigBoundingBoxStyle = UUBase.Common.Serialization.BinaryReaderExtensions.ReadLineStyle(reader)
+        _PivotDimensionUnits = CType(reader.ReadInt32(), UnitType)
+        _timingFontColor = reader.ReadColor()
+        Aegis.Serialization.RingViewItemDisplaySettingsDP.LoadFromDataPackage(UUBase.Common.Serialization.JSONHelper.Deserialize(Of Aegis.Serialization.RingViewItemDisplaySettingsDP)(reader.ReadString(), Aegis.Serialization.SerializationBinder.SerializationSettings()), DisplaySettings)
+        DimensionConditionalVisibility.DisplayLineMinimumLength = reader.ReadDouble()
+        DimensionConditionalVisibility.DisplayTextMinimumLength = reader.ReadDouble()
+    End Sub
+
     Public Overrides Sub writeToStream(ByVal outputStream As System.IO.Stream, ByVal saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
         MyBase.writeToStream(outputStream, saveAsReleaseVersion)
 

@@ -31,6 +31,38 @@ Partial Public Class SlotViewItem
 #End Region
 
 #Region "Base Class Overrides"
+    Public Sub New()
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As Stream)
+        ReadFromStream(inputStream)
+    End Sub
+
+    ''' <summary>Reads what writeToStream writes, in its order.</summary>
+    Public Overrides Sub ReadFromStream(inputStream As Stream)
+        MyBase.ReadFromStream(inputStream)
+        Dim reader As New BinaryReader(inputStream)
+        VersionHelpers.CheckVersion(_CURRENT_VERSION, reader.ReadInt32(), Me.GetType.Name)
+        _showGrid = reader.ReadBoolean()
+        reader.ReadBoolean()
+        _showSequence = reader.ReadBoolean()
+        _scale = reader.ReadSingle()
+        _showScaleRatio = reader.ReadBoolean()
+        _ShowHoleLabels = reader.ReadBoolean()
+        _HoleLabelColor = reader.ReadColor()
+        _HoleLabelFont = reader.ReadFont()
+        _ShowDelays = reader.ReadBoolean()
+        _DelayLabelColor = reader.ReadColor()
+        _DelayLabelFont = reader.ReadFont()
+        _alignToRing = reader.ReadBoolean()
+        _azimuth = reader.ReadDouble()
+        _slotIndex = If(reader.ReadBoolean(), reader.ReadInt32(), New Integer?)
+        _ShowSlotBoundary = reader.ReadBoolean()
+        _Font = reader.ReadFont()
+        If reader.ReadBoolean() Then _gridSettings = New GridDisplaySettings(inputStream)
+    End Sub
+
     ''' <summary>
     ''' Write this report item out to the provided stream
     ''' </summary>

@@ -27,15 +27,18 @@ Namespace Aegis.Licensing
 
         Private ReadOnly _server As New RefusingLicensingServer()
         Private ReadOnly _settings As New GlobalSettingsDouble()
+        Private ReadOnly _service As LicensingService
 
         Public Sub New()
             Settings.Instance.Load(MachineType.None)
+            ' The server is named by this machine's IP: the connection check pings it and looks up
+            ' no name through DNS (it resolves LicensingUrl only when LicensingIp is empty).
             Settings.Instance.LicensingUrl = "localhost"
-            Settings.Instance.LicensingIp = "localhost"
+            Settings.Instance.LicensingIp = Net.IPAddress.Loopback.ToString()
             Settings.Instance.ApiPort = _server.Port
             Dim logger = LogManager.GetLogger("Tests.Aegis.Licensing")
-            Dim service As New LicensingService(New CertificateStoreInMemory(), New ApiService(New RestAuthenticator(logger), logger), logger)
-            AegisLicenseManager.Setup(_settings, service, Settings.Instance)
+            _service = New LicensingService(New CertificateStoreInMemory(), New ApiService(New RestAuthenticator(logger), logger), logger)
+            AegisLicenseManager.Setup(_settings, _service, Settings.Instance)
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose

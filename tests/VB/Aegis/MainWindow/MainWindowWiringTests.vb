@@ -46,9 +46,7 @@ Namespace Aegis.MainWindow
 
         <Fact>
         Public Sub EveryRibbonCommandOfTheJobsReachesAHandler()
-            ' Left out: btn_borrow_designer, btn_licensing_help, btn_unlock_all (the program holds no handler for them under
-            ' any name).
-            Dim commands = {"btn_contact_licensing_support", "aboutButton", "ActiveBlastComboBox", "ActiveHostRockButton", "ActiveHostRockComboBox", "ActiveOreButton", _
+            Dim commands = {"btn_contact_licensing_support", "btn_borrow_designer", "btn_licensing_help", "btn_unlock_all", "aboutButton", "ActiveBlastComboBox", "ActiveHostRockButton", "ActiveHostRockComboBox", "ActiveOreButton", _
                 "ActiveOreComboBox", "addRingSetReportButton", "addScenarioButton", "addScenarioReportButton", _
                 "AdjacentRingDisplaySettingsMenu", "appendRingsMenuItem", "AppMenu_Send_EmailMenuItem", "ApproximationButton", _
                 "assignMeshToBlastButton", "BackupSettingsButton", "batchRenameHolesButton", "BatchRenameRingsButton", _

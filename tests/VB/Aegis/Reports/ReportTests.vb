@@ -136,7 +136,8 @@ Namespace Aegis.Reports
                          GetType(Global.Aegis.ExtendedHoleTableItem), GetType(Global.Aegis.DetonatorLegLengthTable), GetType(Global.Aegis.DetonatorCountTable), GetType(Global.Aegis.DetonatorByDelayTable),
                          GetType(Global.Aegis.DetonatorByLegLengthAndDelayTable), GetType(Global.Aegis.ExplosiveTable2), GetType(Global.Aegis.RingContext_AllCostItemsTable),
                          GetType(Global.Aegis.RingContext_ProductTable), GetType(Global.Aegis.RingsetContext_AllCostItemsTable), GetType(Global.Aegis.RingsetContext_RingCostItemsTable),
-                         GetType(Global.Aegis.SlotContext_CostTable), GetType(Global.Aegis.SlotContext_ProductTable), GetType(Global.Aegis.SlotTableItem), GetType(Global.Aegis.WeightPerDelayTable)}
+                         GetType(Global.Aegis.SlotContext_CostTable), GetType(Global.Aegis.SlotContext_ProductTable), GetType(Global.Aegis.SlotTableItem), GetType(Global.Aegis.WeightPerDelayTable),
+                         GetType(Global.Aegis.RingViewItem), GetType(Global.Aegis.RingSetRingViewItem), GetType(Global.Aegis.PlanViewItem), GetType(Global.Aegis.BlastPlanViewItem), GetType(Global.Aegis.SlotViewItem)}
             Dim report As New Global.Aegis.Report() With {.ID = "Items"}
             Dim page As New Global.Aegis.ReportPage()
             For Each t In types

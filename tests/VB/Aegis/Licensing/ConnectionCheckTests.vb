@@ -17,13 +17,10 @@ Imports UI_Strings = Aegis.My.Resources.UI_Strings
 
 Namespace Aegis.Licensing
 
-    ' Waits (named .pending.vb): the connection check resolves the licensing server's name through DNS, which here
-    ' once took a minute and failed inside a full run, so the check never reached the server stand-in.
     Partial Public Class LicensingTests
 
         <Fact>
         Public Sub TheConnectionCheckReportsTheServerDown()
-            Settings.Instance.LicensingIp = ""
             Using diagnostics As New Global.Aegis.ConnectionDiagnosticsStep()
                 Dim shown As New List(Of String)
                 Dim completed As Boolean
