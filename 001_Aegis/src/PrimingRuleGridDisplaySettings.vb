@@ -33,7 +33,7 @@ Public Class PrimingRuleGridDisplaySettings
     End Property
 
     Public Const PI_COLUMN_SORT_DICTIONARY As String = NameOf(PrimingRuleGridDisplaySettings.ColumnSortDictionary)
-    Private _columnSortDictionary As Dictionary(Of String, SortDirection)
+    Private _columnSortDictionary As New Dictionary(Of String, SortDirection)
 
     ''' <summary>
     ''' Unit usado para exibição dos resultados.

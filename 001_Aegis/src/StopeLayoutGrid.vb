@@ -366,6 +366,7 @@ Public Class StopeLayoutGrid
     End Sub
 
     Private Sub SuperGridControl1_SelectionChanged(sender As Object, e As EventArgs) Handles SuperGridControl1.SelectionChanged
+        If _syncingSelection Then Return
         Dim selection As New List(Of RingEntity)
         For Each element As GridElement In SuperGridControl1.PrimaryGrid.Rows
             Dim row As GridRow = TryCast(element, GridRow)
@@ -579,6 +580,9 @@ Public Class StopeLayoutGrid
     ''' </summary>
     Private Sub SyncGridSelectionWithRingEntity()
 
+        ' Each row written raises SelectionChanged, which is ignored meanwhile (the first row
+        ' deselected would clear the active ring).
+        _syncingSelection = True
         If SuperGridControl1.PrimaryGrid IsNot Nothing Then
             For Each element As GridElement In SuperGridControl1.PrimaryGrid.Rows
                 Dim row As GridRow = TryCast(element, GridRow)
@@ -590,7 +594,9 @@ Public Class StopeLayoutGrid
                 End If
             Next
         End If
+        _syncingSelection = False
     End Sub
+    Private _syncingSelection As Boolean
     ''' <summary>
     ''' The menu bar is emptied on every click. It is refilled only for a right click on a cell, so
     ''' other clicks leave no context menu. With And, GetElementAt is evaluated even for non-right

@@ -18,6 +18,12 @@ Public Class WireframeComboTree
 
 #End Region 'Fields
 
+    ''' <summary>The empty entry (picking it clears the selection); the tree's picks are reported as SelectedMeshChanged.</summary>
+    Public Sub New()
+        _emptyCategory = New CategoryNode(String.Empty)
+        AddHandler Tree.AfterNodeSelect, AddressOf OnSelectedNodeChanged
+    End Sub
+
 #Region "Methods"
 
     ''' <summary>

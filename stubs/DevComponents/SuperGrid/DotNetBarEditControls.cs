@@ -257,7 +257,12 @@ namespace DevComponents.DotNetBar.SuperGrid
     {
         public GridCheckBoxXEditControl() { CheckedChanged += (s, e) => EditorSupport.Changed(this); }
 
-        public virtual object EditorValue { get => Checked; set => Checked = value != null && !(value is DBNull) && Convert.ToBoolean(value); }
+        /// <summary>A text that names no Boolean is checked when it is the check box's CheckValueChecked.</summary>
+        public virtual object EditorValue
+        {
+            get => Checked;
+            set => Checked = value is string s && !bool.TryParse(s, out _) ? Equals(s, CheckValueChecked) : value != null && !(value is DBNull) && Convert.ToBoolean(value);
+        }
         public virtual Type EditorValueType => typeof(bool);
 
         #region common members

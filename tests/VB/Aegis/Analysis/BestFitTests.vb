@@ -19,14 +19,7 @@ Namespace Aegis.Analysis
             ComputeBreakCavity(settings, blast)
             Dim cavity = blast.BreakMesh.BoundingBox
             Using viewport As New UU_CAD.CADViewportControl()
-                Using form As New Global.Aegis.CreateFieldForm2(settings, blast, viewport)
-                    form.Field = Global.Aegis.CreateFieldForm2.FieldType.Klein
-                    form.Resolution = 0.25
-                    form.ComputeMargin = 2
-                    Click(form, "ComputeButton_Click")
-                    WaitFor(Function() blast.Field IsNot Nothing)
-                    Click(form, "okButton_Click")
-                End Using
+                ComputeField(settings, blast, viewport, Global.Aegis.CreateFieldForm2.FieldType.Klein, 0.25)
                 Using form As New Global.Aegis.BestFitForm2(settings, blast, viewport, Nothing)
                     Click(form, "BestFitForm2_Shown")
                     form.GetType().GetMethod("ColorTreeNode", Flags, Nothing, {GetType(Global.Aegis.Blast)}, Nothing).Invoke(form, {blast})

@@ -15,35 +15,6 @@ Namespace Aegis.Analysis
 
         Friend Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
 
-        ''' <summary>
-        ''' The test thread as the windows' UI thread: what their workers post or send back waits in a queue
-        ''' that WaitFor runs on it. (Mono's WindowsFormsSynchronizationContext hands posts to the thread that
-        ''' first made one, which need not be this one when tests run side by side.)
-        ''' </summary>
-        Private NotInheritable Class TestThreadContext
-            Inherits Threading.SynchronizationContext
-
-            Friend ReadOnly Queue As New Concurrent.ConcurrentQueue(Of Action)
-
-            Public Overrides Sub Post(d As Threading.SendOrPostCallback, state As Object)
-                Queue.Enqueue(Sub() d(state))
-            End Sub
-
-            Public Overrides Sub Send(d As Threading.SendOrPostCallback, state As Object)
-                Using done As New Threading.ManualResetEventSlim()
-                    Queue.Enqueue(Sub()
-                                      Try
-                                          d(state)
-                                      Finally
-                                          done.Set()
-                                      End Try
-                                  End Sub)
-                    done.Wait()
-                End Using
-            End Sub
-
-        End Class
-
         ''' <summary>A project whose blast holds the charges (2 m to 9 m) of a ring of two vertical holes 2 m apart.</summary>
         Friend Shared Function NewSettingsWithBlast(ByRef blast As Global.Aegis.Blast) As Global.Aegis.GlobalSettings
             Dim project As New AegisProject()
@@ -68,31 +39,12 @@ Namespace Aegis.Analysis
 
         ''' <summary>Lets the window's background work post its results back, until done says so (at most a minute).</summary>
         Friend Shared Sub WaitFor(done As Func(Of Boolean))
-            Dim waited = Stopwatch.StartNew()
-            Dim queue = UIThread.Queue
-            While Not done() AndAlso waited.Elapsed.TotalSeconds < 60
-                Dim work As Action = Nothing
-                While queue.TryDequeue(work)
-                    work()
-                End While
-                Application.DoEvents()
-                Threading.Thread.Sleep(20)
-            End While
-            Assert.True(done())
+            Assert.True(TestUIThread.WaitFor(done))
         End Sub
-
-        <ThreadStatic> Private Shared _uiThread As TestThreadContext
-
-        Private Shared ReadOnly Property UIThread As TestThreadContext
-            Get
-                If _uiThread Is Nothing Then _uiThread = New TestThreadContext()
-                Return _uiThread
-            End Get
-        End Property
 
         ''' <summary>A handler of the window run on the test thread as its UI thread (a window made since may have put in its own context).</summary>
         Friend Shared Sub Click(form As Form, handler As String)
-            Threading.SynchronizationContext.SetSynchronizationContext(UIThread)
+            TestUIThread.Enter()
             form.GetType().GetMethod(handler, Flags).Invoke(form, {form, EventArgs.Empty})
         End Sub
 
@@ -152,18 +104,25 @@ Namespace Aegis.Analysis
             Assert.InRange(blast.HostRockVolumeBroken, 0.93 * half, 1.07 * half)
         End Sub
 
+        ''' <summary>The field of the kind computed in the window Main's btn_create_field opens on the active blast, kept by OK.</summary>
+        Friend Shared Sub ComputeField(settings As Global.Aegis.GlobalSettings, blast As Global.Aegis.Blast, viewport As UU_CAD.CADViewportControl, kind As Global.Aegis.CreateFieldForm2.FieldType, resolution As Double)
+            Using form As New Global.Aegis.CreateFieldForm2(settings, blast, viewport)
+                form.Field = kind
+                form.Resolution = resolution
+                form.ComputeMargin = 2
+                Click(form, "ComputeButton_Click")
+                WaitFor(Function() blast.Field IsNot Nothing)
+                Click(form, "okButton_Click")
+            End Using
+        End Sub
+
         ''' <summary>The energy field of a blast as Main's btn_create_field opens the window on the active blast (Klein field).</summary>
         <Fact>
         Public Sub EnergyFieldOfABlastFallsAwayFromItsCharges()
             Dim blast As Global.Aegis.Blast = Nothing
             Dim settings = NewSettingsWithBlast(blast)
-            Using viewport As New UU_CAD.CADViewportControl(), form As New Global.Aegis.CreateFieldForm2(settings, blast, viewport)
-                form.Field = Global.Aegis.CreateFieldForm2.FieldType.Klein
-                form.Resolution = 0.5
-                form.ComputeMargin = 2
-                Click(form, "ComputeButton_Click")
-                WaitFor(Function() blast.Field IsNot Nothing)
-                Click(form, "okButton_Click")
+            Using viewport As New UU_CAD.CADViewportControl()
+                ComputeField(settings, blast, viewport, Global.Aegis.CreateFieldForm2.FieldType.Klein, 0.5)
             End Using
             Dim field = blast.Field
             Dim inPlane = ValueAt(field, New Point3(1, 0, 5.5))
@@ -182,13 +141,8 @@ Namespace Aegis.Analysis
             Dim settings = NewSettingsWithBlast(blast)
             ' The coefficients as the window keeps them from its last OK: ANFO in 80 mm charges.
             settings.StringMap("CreateFieldForm2 - HolmbergCoefficients") = "1" & vbLf & "charge:80.00 ANFO 700 0.7 1.5"
-            Using viewport As New UU_CAD.CADViewportControl(), form As New Global.Aegis.CreateFieldForm2(settings, blast, viewport)
-                form.Field = Global.Aegis.CreateFieldForm2.FieldType.Holmberg
-                form.Resolution = 0.5
-                form.ComputeMargin = 2
-                Click(form, "ComputeButton_Click")
-                WaitFor(Function() blast.Field IsNot Nothing)
-                Click(form, "okButton_Click")
+            Using viewport As New UU_CAD.CADViewportControl()
+                ComputeField(settings, blast, viewport, Global.Aegis.CreateFieldForm2.FieldType.Holmberg, 0.5)
             End Using
             ' Midway between the holes at mid charge: 1 m from each 7 m column of charge.
             Dim perMetre = blast.Charges.First().mass / 7

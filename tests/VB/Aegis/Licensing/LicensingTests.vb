@@ -101,19 +101,37 @@ Namespace Aegis.Licensing
             Return CType(CObj(parent.Controls.Find(name, True).Single()), T)
         End Function
 
-        ''' <summary>Pumps this thread's messages until the job is done (at most a minute).</summary>
+        ''' <summary>Runs the job on this thread as the UI thread, until it is done (at most a minute).</summary>
         Private Shared Sub Pump(job As Func(Of Task))
+            TestUIThread.Enter()
             Dim running = job()
             Pump(Function() running.IsCompleted)
             running.GetAwaiter().GetResult()
         End Sub
 
         Private Shared Sub Pump(done As Func(Of Boolean))
-            Dim waited = Stopwatch.StartNew()
-            While Not done() AndAlso waited.Elapsed.TotalSeconds < 60
-                Application.DoEvents()
-                Thread.Sleep(10)
-            End While
+            TestUIThread.WaitFor(done)
+        End Sub
+
+        <Fact>
+        Public Sub TheConnectionCheckReportsTheServerDown()
+            Using diagnostics As New Global.Aegis.ConnectionDiagnosticsStep()
+                Dim shown As New List(Of String)
+                Dim completed As Boolean
+                AddHandler diagnostics.DisplayErrorTextRequest, Sub(s, e) shown.Add(e.Message)
+                AddHandler diagnostics.RegistrationCompleted, Sub(s, e) completed = True
+
+                ' The retry link of the connection row asks the server again.
+                TestUIThread.Enter()
+                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                    Invoke(diagnostics.Controls.Find("lbl_retry_connection", True).Single(), {EventArgs.Empty})
+                Pump(Function() shown.Count > 0)
+
+                Assert.Contains("GET /health", _server.Requests)
+                Assert.Equal({String.Format(UI_Strings.str_TheServerIsOfflinePleaseCheckToMakeSureItSTurnedOnAndBothItAndYourMachineAreConnectedToTheNetworkAndThenTryAgain0, "")}, shown)
+                Assert.Equal(CircularProgressBarStatus.Fail, Find(Of calmeZo.UI.Controls.ProgressBars.CircularProgressBarWithCheckMarks)(diagnostics, "progress_connect").Status)
+                Assert.False(completed)
+            End Using
         End Sub
 
     End Class

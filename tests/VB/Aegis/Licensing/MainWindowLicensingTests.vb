@@ -77,6 +77,7 @@ Namespace Aegis.Licensing
                 Dim checkedIn As Boolean
                 AddHandler AegisLicenseManager.ClientServerLicenseManager.CheckInComplete, Sub(s, e) checkedIn = True
 
+                TestUIThread.Enter()
                 Item(main, "btn_unlock_all").RaiseClick()
                 Pump(Function() checkedIn)
 

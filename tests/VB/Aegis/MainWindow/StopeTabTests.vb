@@ -17,6 +17,16 @@ Namespace Aegis.MainWindow
         End Sub
 
         <Fact>
+        Public Sub RingPickedInTheRingComboBecomesTheActiveRing()
+            Using window As New RibbonWindow()
+                Dim rings = window.Item(Of ComboBoxItem)("ringComboBox")
+                rings.SelectedItem = rings.Items.Cast(Of DevComponents.Editors.ComboItem)().Single(Function(i) i.Text = "R2")
+                Application.DoEvents()
+                Assert.Same(window.RingSet.RingEntities(1), window.RingSet.SelectedRing)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub CreateRingSetOpensItsWindowWithTheDatabasesDrillRigs()
             Using window As New RibbonWindow()
                 window.Settings.DefaultProject.StopeLayoutParameters = New Global.UUBase.RingGeneration.StopeLayoutParameters() With {.DrillRig = window.Rig}

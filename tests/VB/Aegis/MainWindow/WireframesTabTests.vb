@@ -13,6 +13,17 @@ Namespace Aegis.MainWindow
             End Using
         End Sub
 
+        <Fact>
+        Public Sub DriftApproximationTakesTheWireframePickedInItsWireframeTree()
+            Using window As New RibbonWindow()
+                Dim form = window.Click(Of Global.Aegis.DriftApproximationForm)("driftApproximationButton")
+                Dim meshes = DirectCast(form.Controls.Find("meshSandComboControl", True).Single(), Global.Aegis.WireframeComboTree)
+                Dim voids = meshes.Nodes(1)
+                meshes.Tree.SelectedNode = voids.Nodes(0)
+                Assert.Same(window.Mesh, form.Mesh)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
