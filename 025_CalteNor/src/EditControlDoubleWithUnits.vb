@@ -15,6 +15,13 @@ Public Class EditControlDoubleWithUnits
         LicenseManager.Validate(GetType(EditControlDoubleWithUnits))
     End Sub
 
+    ''' <summary>The column hands its settings and its unit converter in through its EditorParams.</summary>
+    Public Sub New(ByVal arguments As InputArguments)
+        MyBase.New(New DoubleTextInputArguments() With {.DisplayedDigits = arguments.DisplayedDigits, .DisplayTrailingZeros = arguments.DisplayTrailingZeros,
+                   .ShowInfinity = arguments.ShowInfinity, .ShowNaN = arguments.ShowNaN, .EmptyInputIsNaN = arguments.EmptyInputIsNaN})
+        _Converter = New DoubleWithUnit(arguments.UnitConverter, arguments.DisplayUnit)
+    End Sub
+
     Public Overrides ReadOnly Property EditorFormattedValue As String
         Get
             If Me.EditorCell Is Nothing Then

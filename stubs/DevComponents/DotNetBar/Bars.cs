@@ -36,6 +36,7 @@ namespace DevComponents.DotNetBar
 
         void IItemOwner.ItemsChanged()
         {
+            OnItemsChanged();
             dirty = true;
             if (IsHandleCreated) BeginInvoke((Action)RefreshItems);
         }
@@ -55,6 +56,9 @@ namespace DevComponents.DotNetBar
             foreach (ToolStripItem v in Strip.Items) v.Click += (s, e) => ItemClick?.Invoke(s, e);
             OnItemsShown();
         }
+
+        /// <summary>Called at once when items are added or removed, before they are shown again.</summary>
+        internal virtual void OnItemsChanged() { }
 
         /// <summary>Called once the items have been shown again.</summary>
         internal virtual void OnItemsShown() { }
@@ -174,6 +178,19 @@ namespace DevComponents.DotNetBar
         }
 
         internal override void OnItemsShown() { ShowSelectedDockItem(); }
+
+        /// <summary>A dock container item taken off the bar takes its control along at once, as the library's bars
+        /// hold only their own items' controls: disposing the emptied bar leaves the item's panel whole.</summary>
+        internal override void OnItemsChanged()
+        {
+            foreach (var d in new List<DockContainerItem>(dockTabs.Keys))
+            {
+                if (Items.Contains(d)) continue;
+                DockTabControl.Tabs.Remove(dockTabs[d]);
+                dockTabs.Remove(d);
+                if (d.Control != null && d.Control.Parent == DockTabControl) DockTabControl.Controls.Remove(d.Control);
+            }
+        }
 
         /// <summary>Shows the dock container items as the tabs of the dock tab strip, the selected one's control
         /// over them.</summary>
