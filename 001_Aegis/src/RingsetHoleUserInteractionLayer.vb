@@ -171,7 +171,7 @@ Public Class RingsetHoleUserInteractionLayer
 
 		Dim unavailabelHoles = RingsetHolesScreenElement.GetUnavailableHoles
 
-		Using holeEnum = RingsetHolesScreenElement.HoleCenters.GetEnumerator()
+		Using holeEnum As IEnumerator(Of KeyValuePair(Of Hole, ScreenHole)) = RingsetHolesScreenElement.HoleCenters.GetEnumerator()
 			Do While holeEnum.MoveNext
 				With holeEnum.Current
 					Dim currentHole = .Key
@@ -213,7 +213,7 @@ Public Class RingsetHoleUserInteractionLayer
 		If Not CBool(My.Computer.Keyboard.ShiftKeyDown Or My.Computer.Keyboard.CtrlKeyDown) Then
 			SelectedHoles.Clear()
 		End If
-		Using holeEnum = RingsetHolesScreenElement.HoleCenters.GetEnumerator()
+		Using holeEnum As IEnumerator(Of KeyValuePair(Of Hole, ScreenHole)) = RingsetHolesScreenElement.HoleCenters.GetEnumerator()
 			Do While holeEnum.MoveNext
 				Dim kvp = holeEnum.Current
 				Dim currentHole = kvp.Key
@@ -245,7 +245,7 @@ Public Class RingsetHoleUserInteractionLayer
 		Dim postSelectionInclusiveRectangle As RectangleF = e.Rectangle
 		Dim newlySelectedHoles As List(Of Hole) = New List(Of Hole)
 		Dim unavailableHoles = RingsetHolesScreenElement.GetUnavailableHoles
-		Using enumerator As Dictionary(Of Hole, ScreenHole).Enumerator = RingsetHolesScreenElement.HoleCenters.GetEnumerator()
+		Using enumerator As IEnumerator(Of KeyValuePair(Of Hole, ScreenHole)) = RingsetHolesScreenElement.HoleCenters.GetEnumerator()
 			While enumerator.MoveNext()
 				Dim current As KeyValuePair(Of Hole, ScreenHole) = enumerator.Current
 				Dim currentHole = current.Key

@@ -559,7 +559,8 @@ Partial Class TimingManager
         TimingGridSettings1_TimingGridSettings.Units = CalteNor.AwesomeGridEnumerations.GridUnits.Metric
         ControlInteractionObject1_TimingGridController.DisplaySettings = TimingGridSettings1_TimingGridSettings
         ControlInteractionObject1_TimingGridController.InteractionObject = Nothing
-        Me.TimingGrid.DataBindings.Add(New System.Windows.Forms.Binding("LevelOfDetail", ControlInteractionObject1_TimingGridController, "TimingEntryMode", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.TimingGrid.ControlInteractionObject = ControlInteractionObject1_TimingGridController
+        Me.TimingGrid.DataBindings.Add(New System.Windows.Forms.Binding("LevelOfDetail", ControlInteractionObject1_TimingGridController, "DisplaySettings.LevelOfDetail", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.TimingGrid.DataBindings.Add(New System.Windows.Forms.Binding("InteractionObject", ControlInteractionObject1_TimingGridController, "InteractionObject", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.TimingGrid.DataBindings.Add(New System.Windows.Forms.Binding("ShowHoleLength", TimingGridSettings1_TimingGridSettings, "ShowHoleLengthColumn", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.TimingGrid.DataBindings.Add(New System.Windows.Forms.Binding("ShowChargeLength", TimingGridSettings1_TimingGridSettings, "ShowChargeLengthColumn", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))

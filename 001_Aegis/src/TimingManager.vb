@@ -49,20 +49,20 @@ Partial Public Class TimingManager
         btn_time_by_charge.DataBindings.Clear()
         btn_time_by_charge.DataBindings.Add(New Binding("Checked",
                                            Controller,
-                                           "TimeByCharge",
+                                           "TimingByCharge",
                                            True, DataSourceUpdateMode.OnPropertyChanged))
 
 
         btn_time_by_hole.DataBindings.Clear()
         btn_time_by_hole.DataBindings.Add(New Binding("Checked",
                                           Controller,
-                                          "TimeByHole",
+                                          "TimingByHole",
                                           True, DataSourceUpdateMode.OnPropertyChanged))
 
         btn_time_by_priming_point.DataBindings.Clear()
         btn_time_by_priming_point.DataBindings.Add(New Binding("Checked",
                                                    Controller,
-                                                   "TimeByPrimingPoint",
+                                                   "TimingByPrimingPoint",
                                                    True, DataSourceUpdateMode.OnPropertyChanged))
 
         chk_show_hole_length_column_in_grid.DataBindings.Clear()
@@ -85,13 +85,13 @@ Partial Public Class TimingManager
         ' These bindings hold the DisplaySettings object current at this point, so they must come
         ' after Settings is assigned above, which replaces it; bound earlier, they would follow
         ' the designer's discarded instance.
-        btn_realistic_view.DataBindings.Add(New Binding("Checked", PlanViewControl.DisplaySettings, "IsRealisticView", True, DataSourceUpdateMode.OnPropertyChanged))
+        btn_realistic_view.DataBindings.Add(New Binding("Checked", PlanViewControl.DisplaySettings, "isRealisticMode", True, DataSourceUpdateMode.OnPropertyChanged))
         btn_relative_view.DataBindings.Clear()
-        btn_relative_view.DataBindings.Add(New Binding("Checked", PlanViewControl.DisplaySettings, "IsRelativeView", True, DataSourceUpdateMode.OnPropertyChanged))
+        btn_relative_view.DataBindings.Add(New Binding("Checked", PlanViewControl.DisplaySettings, "isRelativeCollarMode", True, DataSourceUpdateMode.OnPropertyChanged))
         btn_relative_hole_view.DataBindings.Clear()
-        btn_relative_hole_view.DataBindings.Add(New Binding("Checked", PlanViewControl.DisplaySettings, "IsRelativeHoleView", True, DataSourceUpdateMode.OnPropertyChanged))
-        btn_undo.DataBindings.Add(New Binding("Enabled", Controller, "UndoAvailable", True, DataSourceUpdateMode.OnPropertyChanged))
-        btn_redo.DataBindings.Add(New Binding("Enabled", Controller, "RedoAvailable", True, DataSourceUpdateMode.OnPropertyChanged))
+        btn_relative_hole_view.DataBindings.Add(New Binding("Checked", PlanViewControl.DisplaySettings, "isRelativeHoleMode", True, DataSourceUpdateMode.OnPropertyChanged))
+        btn_undo.DataBindings.Add(New Binding("Enabled", Controller, "UndoableActionsAvailable", True, DataSourceUpdateMode.OnPropertyChanged))
+        btn_redo.DataBindings.Add(New Binding("Enabled", Controller, "RedoableActionsAvailable", True, DataSourceUpdateMode.OnPropertyChanged))
 
         ' GRID DISPLAY
         chk_show_compass_in_view.DataBindings.Clear()
@@ -104,13 +104,13 @@ Partial Public Class TimingManager
         ' two bindings, so the collection is cleared once before both are added.
         chk_show_compass_in_view.DataBindings.Add(New Binding("Enabled",
                                                   PlanViewControl.DisplaySettings,
-                                                  "IsRealisticView",
+                                                  "isRealisticMode",
                                                   True, DataSourceUpdateMode.OnPropertyChanged))
 
         chk_show_scale_in_view.DataBindings.Clear()
         chk_show_scale_in_view.DataBindings.Add(New Binding("Enabled",
                                                 PlanViewControl.DisplaySettings,
-                                                "IsRealisticView",
+                                                "isRealisticMode",
                                                 True, DataSourceUpdateMode.OnPropertyChanged))
         chk_show_scale_in_view.DataBindings.Add(New Binding("Checked",
                                                 PlanViewControl.DisplaySettings,
@@ -125,7 +125,7 @@ Partial Public Class TimingManager
 
         btn_show_view_grid.DataBindings.Add(New Binding("Enabled",
                                             PlanViewControl.DisplaySettings,
-                                            "IsRealisticView",
+                                            "isRealisticMode",
                                             True, DataSourceUpdateMode.OnPropertyChanged))
     End Sub
 
@@ -183,7 +183,7 @@ Partial Public Class TimingManager
 
     Private Sub btn_undo_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_undo.Click
         ' Undo and redo go through the shared interaction object. The buttons are enabled through
-        ' the controller's UndoAvailable and RedoAvailable bindings.
+        ' the controller's UndoableActionsAvailable and RedoableActionsAvailable bindings.
         Controller.InteractionObject.Undo()
     End Sub
 
@@ -195,7 +195,7 @@ Partial Public Class TimingManager
 
     Private Sub btn_time_by_hole_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_time_by_hole.Click
         ' The handler only changes the controller's mode. The checked state of the three
-        ' entry-mode buttons follows from their TimeBy bindings.
+        ' entry-mode buttons follows from their TimingBy bindings.
         Controller.UpdateTimingEntryMode(TimingGridSettings.GridLevelDetail.Hole)
     End Sub
 

@@ -14,7 +14,7 @@ Namespace Timing.Grid
 
         Public Event SettingsButtonPressed(sender As Object, e As EventArgs)
 
-        Private ReadOnly _controller As New TimingGridController()
+        Private _controller As New TimingGridController()
         Private ReadOnly _grid As New SuperGridControl()
         Private ReadOnly _settingsButton As New DevComponents.DotNetBar.ButtonX()
 
@@ -64,6 +64,21 @@ Namespace Timing.Grid
             End Get
             Set(value As TimingGridSettings)
                 _controller.DisplaySettings = value
+                UpdateColumns()
+            End Set
+        End Property
+
+        ''' <summary>The controller whose rows the grid shows; the form's designer hands in the one its bindings read.</summary>
+        <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+        Public Property ControlInteractionObject As TimingGridController
+            Get
+                Return _controller
+            End Get
+            Set(value As TimingGridController)
+                RemoveHandler _controller.PropertyChanged, AddressOf OnControllerPropertyChanged
+                _controller = value
+                AddHandler _controller.PropertyChanged, AddressOf OnControllerPropertyChanged
+                _grid.PrimaryGrid.DataSource = _controller.Rows
                 UpdateColumns()
             End Set
         End Property

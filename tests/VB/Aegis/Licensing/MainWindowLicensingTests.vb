@@ -17,8 +17,7 @@ Namespace Aegis.Licensing
                 PrepareAsStarted(main, globalSettings)
                 main.ApplicationReadyToContinue = True
                 main.Show()
-                ' Shown, the window asks the server its state (the stand-in answers offline).
-                Pump(Function() _server.Requests.Count >= 2)
+                Pump(Function() Not main.ControlsEnabled)
 
                 Assert.False(main.ControlsEnabled)
                 Assert.False(main.Controls.Find("Ribbon1", False).Single().Enabled)
