@@ -32,6 +32,14 @@ Namespace Aegis.Views
             Return ring
         End Function
 
+        ''' <summary>A new project's settings with the ring set made active as the program does it: in its scenario first (an active stope takes its scenario along).</summary>
+        Private Shared Function SettingsWithActive(ringSet As Global.Aegis.RingSet) As Global.Aegis.GlobalSettings
+            Dim settings As New Global.Aegis.GlobalSettings()
+            settings.ActiveProject.ActiveScenario.RingSets.Add(ringSet)
+            settings.InteractionObject.ActiveStope = ringSet
+            Return settings
+        End Function
+
         ''' <summary>A ring set along y (reference line at x = 2, z = 1), drilled by one rig, holding rings at y = 0 and y = spacing.</summary>
         Private Shared Function NewRingSet(Optional spacing As Double = 3) As AegisRingSet
             Dim line As New Global.Aegis.AegisPath(New List(Of Point3) From {New Point3(2, -5, 1), New Point3(2, spacing + 7, 1)}, Color.Red, "RL", String.Empty)
@@ -147,9 +155,7 @@ Namespace Aegis.Views
             Dim ringSet = NewRingSet()
             ' A new ring set's settings as a fresh install gives them (not those a saved user settings file holds).
             ringSet.DisplaySettings = Global.Aegis.RingSetDisplaySettings.DefaultValue()
-            Dim settings As New Global.Aegis.GlobalSettings()
-            settings.ActiveProject.ActiveScenario.RingSets.Add(ringSet)
-            settings.InteractionObject.ActiveStope = ringSet
+            Dim settings = SettingsWithActive(ringSet)
             Dim view = RingView(ringSet.RingEntities(0))
             view.RendererDisplaySettings = New Global.Aegis.RingRendererDisplaySettingsCoordinator(settings).RendererDisplaySettings
             Dim primer = ringSet.RingEntities(0).Ring.Holes(1).Charges(0).primingPoints(0)
@@ -164,9 +170,7 @@ Namespace Aegis.Views
         <Fact>
         Public Sub PlanViewHidesTheRingMarkersWhenTheRingSetsPlanSettingsSaySo()
             Dim ringSet = NewRingSet()
-            Dim settings As New Global.Aegis.GlobalSettings()
-            settings.ActiveProject.ActiveScenario.RingSets.Add(ringSet)
-            settings.InteractionObject.ActiveStope = ringSet
+            Dim settings = SettingsWithActive(ringSet)
             Using view As New Global.Aegis.StopeLayoutControl(settings, Nothing, Nothing, Global.Aegis.StopeLayoutControl.ViewType.PlanView) With {.Size = New Size(Size, Size)}
                 Dim paint = Function()
                                 Dim bmp As New Bitmap(Size, Size)
@@ -188,10 +192,7 @@ Namespace Aegis.Views
         <Fact>
         Public Sub RingViewSettingChangedOnTheRingSetReachesTheView()
             Dim ringSet = NewRingSet()
-            Dim settings As New Global.Aegis.GlobalSettings()
-            ' As the program makes a ring set active: in its scenario first (an active stope takes its scenario along).
-            settings.ActiveProject.ActiveScenario.RingSets.Add(ringSet)
-            settings.InteractionObject.ActiveStope = ringSet
+            Dim settings = SettingsWithActive(ringSet)
             Dim coordinator As New Global.Aegis.RingRendererDisplaySettingsCoordinator(settings)
             Dim updates As Integer = 0
             AddHandler coordinator.RingRendererDisplaySettingsUpdated, Sub(s) updates += 1
@@ -211,9 +212,7 @@ Namespace Aegis.Views
         <Fact>
         Public Sub GridStepTypedInTheGridDisplaySectionIsDrawnInTheRingView()
             Dim ringSet = NewRingSet()
-            Dim settings As New Global.Aegis.GlobalSettings()
-            settings.ActiveProject.ActiveScenario.RingSets.Add(ringSet)
-            settings.InteractionObject.ActiveStope = ringSet
+            Dim settings = SettingsWithActive(ringSet)
             Dim view = RingView(ringSet.RingEntities(0))
             view.RendererDisplaySettings = New Global.Aegis.RingRendererDisplaySettingsCoordinator(settings).RendererDisplaySettings
             Dim before = Draw(view)
@@ -232,9 +231,7 @@ Namespace Aegis.Views
         <Fact>
         Public Sub RingViewShowGridItemSwitchesTheRingSetsGridAndTheViewFollows()
             Dim ringSet = NewRingSet()
-            Dim settings As New Global.Aegis.GlobalSettings()
-            settings.ActiveProject.ActiveScenario.RingSets.Add(ringSet)
-            settings.InteractionObject.ActiveStope = ringSet
+            Dim settings = SettingsWithActive(ringSet)
             Using view As New Global.Aegis.HoleLayoutControl(settings, Nothing, Nothing)
                 Assert.NotNull(view.Renderer)
                 Dim showGrid = view.Controls.OfType(Of DevComponents.DotNetBar.Bar)().SelectMany(Function(b) AllItems(b.Items)).OfType(Of DevComponents.DotNetBar.ButtonItem)().Single(Function(i) i.Text = "Show Grid")
@@ -255,9 +252,7 @@ Namespace Aegis.Views
         <Fact>
         Public Sub PlanViewMarksTheRingMadeActiveElsewhere()
             Dim ringSet = NewRingSet()
-            Dim settings As New Global.Aegis.GlobalSettings()
-            settings.ActiveProject.ActiveScenario.RingSets.Add(ringSet)
-            settings.InteractionObject.ActiveStope = ringSet
+            Dim settings = SettingsWithActive(ringSet)
             Using view As New Global.Aegis.StopeLayoutControl(settings, Nothing, Nothing, Global.Aegis.StopeLayoutControl.ViewType.PlanView) With {.Size = New Size(Size, Size)}
                 Assert.NotNull(view.Renderer)
                 Assert.Same(ringSet.RingEntities(0), view.Renderer.SelectedRing)
