@@ -154,6 +154,8 @@ Partial Public Class AvailableSurpacStringRecordOptions
             ' This is the same defaults-folder path that Load reads, not SerializationFullPath.
             userPath = Path.Combine(ProjectConstants.DefaultSettingsFolderPath, SerializationFileName)
             log.Debug("Saving to : {0}.")
+            ' The settings folder isn't shipped with the program's samples: it is made on the first save.
+            Directory.CreateDirectory(ProjectConstants.DefaultSettingsFolderPath)
             JSONHelper.SerializeToFile(Of AvailableSurpacStringRecordOptions)(item, userPath, JSONHelper.DefaultJSONSerializationSettings)
         Catch ex As Exception
             log.Error(ex, "Failed to save available surpac string record options.")

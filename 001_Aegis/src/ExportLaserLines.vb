@@ -127,8 +127,8 @@ Public Class ExportLaserLines
         ' The pivot distance is editable only while the dump correction factor is applied.
         CreateNewNegatedBinding(Me.dui_DumpRingPivotDistance, "IsInputReadOnly", Me.m_ExportLaserLinesController, "ApplyDumpCorrectionFactor", False)
         CreateNewBinding(Me.chkbox_UseDumpCorrectionFactor, "Checked", Me.m_ExportLaserLinesController, "ApplyDumpCorrectionFactor", DataSourceUpdateMode.OnPropertyChanged, True, True)
-        ' OK stays disabled until the controller's IsReadyForApply is true.
-        CreateNewBinding(Me.OKButton, "Enabled", Me.m_ExportLaserLinesController, "IsReadyForApply", DataSourceUpdateMode.OnPropertyChanged, True, True)
+        ' OK stays disabled until the controller's EnableOk is true (a file name is given).
+        CreateNewBinding(Me.OKButton, "Enabled", Me.m_ExportLaserLinesController, "EnableOk", DataSourceUpdateMode.OnPropertyChanged, True, True)
         CreateNewBinding(Me.chkbx_project_to_lowest_elevation, "Checked", Me.m_ExportLaserLinesController, "ProjectToLowestElevation", DataSourceUpdateMode.OnPropertyChanged, True, True)
     End Sub
 

@@ -50,8 +50,15 @@ Public Class ExportLaserLinesController
             m_enableOk = value
             Update()
             OnPropertyChanged(NameOf(EnableOk))
+            RaiseEvent EnableOkChanged(Me, EventArgs.Empty)
         End Set
     End Property
+
+    ''' <summary>
+    ''' Raised with PropertyChanged, as is ApplyDumpCorrectionFactorChanged: the window's OK button and pivot
+    ''' distance follow these (Mono's bindings follow a property's own Changed event, not PropertyChanged).
+    ''' </summary>
+    Public Event EnableOkChanged As EventHandler
 
     Public Const PI_PROJECT_TO_LOWEST_ELEVATION As String = "ProjectToLowestElevation"
     Private m_projectToLowestElevation As Boolean
@@ -107,8 +114,11 @@ Public Class ExportLaserLinesController
             m_applyDumpCorrectionFactor = value
             Update()
             OnPropertyChanged(NameOf(ApplyDumpCorrectionFactor))
+            RaiseEvent ApplyDumpCorrectionFactorChanged(Me, EventArgs.Empty)
         End Set
     End Property
+
+    Public Event ApplyDumpCorrectionFactorChanged As EventHandler
 
     Public Const PI_FIXED_RING_PIVOT_DISTANCE As String = "RingPivotDistance"
     Private m_ringPivotDistance As Double

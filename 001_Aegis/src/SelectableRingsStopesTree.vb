@@ -874,8 +874,8 @@ Public Class SelectableRingsStopesTree
         Public Sub New(stope As RingSet, showCheckBox As Boolean)
             Me.Stope = stope
             Text = stope.ID
-            Cells(0).CheckBoxVisible = showCheckBox
-            Cells(0).CheckBoxStyle = eCheckBoxStyle.CheckBox
+            ' The check box stands in the tree's second column, where the tree reads and sets it.
+            Cells.Add(New Cell() With {.CheckBoxVisible = showCheckBox, .CheckBoxStyle = eCheckBoxStyle.CheckBox, .CheckBoxThreeState = showCheckBox})
             Expand()
         End Sub
 
@@ -921,7 +921,9 @@ Public Class SelectableRingsStopesTree
             _IsMetric = isMetric
             _ring_excluded_from_selection = excludeFromSelection
             _allow_locked_ring_selection = allowLockedRingSelection
-            _ring_cell = Cells(0)
+            ' The check box stands in the tree's second column, where the tree reads and sets it.
+            _ring_cell = New Cell()
+            Cells.Add(_ring_cell)
             Text = ring.Id
             If markEditedRings Then
                 _ring_cell_status = New Cell()
@@ -1034,7 +1036,8 @@ Public Class SelectableRingsStopesTree
         Public Sub New(blast As Blast, isMetric As Boolean, showCheckBox As Boolean, excludeFromSelection As Boolean, showCheckBoxWhenBlastHasNoCharges As Boolean)
             _blast = blast
             _IsMetric = isMetric
-            _blastCell = Cells(0)
+            _blastCell = New Cell()
+            Cells.Add(_blastCell)
             Text = blast.Id
             Image = My.Resources.blast_16x16
             SetCheckbox(showCheckBox AndAlso Not excludeFromSelection AndAlso (showCheckBoxWhenBlastHasNoCharges OrElse blast.RingEntities.Count > 0))

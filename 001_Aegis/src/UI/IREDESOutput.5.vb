@@ -244,8 +244,9 @@ Partial Public Class IREDESOutput
     Private Sub UpdateNAVHolesBasedOnOption(navRing As Ring)
         If navRing Is Nothing Then Return
 
-        ' Only option 1 changes the NAV points, and only when the ring has an alternate
-        ' transformation origin. Any other value leaves them as they are.
+        ' The NAV points stand about the ring's origin (its reference-line intersection); option 1
+        ' moves them to the ring's alternate transformation origin when it has one.
+        navRing.UpdateNAVPoints(navRing.Origin)
         Select Case NAVHoleOrigin
             Case 1
                 If navRing.AlternateTransformationOrigin IsNot Nothing Then

@@ -166,14 +166,14 @@ namespace DevComponents.DotNetBar
             }
         }
 
-        /// <summary>Closes a dock tab, unless a handler cancels it.</summary>
+        /// <summary>Closes a dock tab, unless a handler cancels it; an item already taken off the bar stays off.</summary>
         public void CloseDockTab(DockContainerItem item)
         {
             var e = new DockTabClosingEventArgs(item, eEventSource.Code);
             DockTabClosing?.Invoke(this, e);
             Manager?.RaiseDockTabClosing(this, e);
             if (e.Cancel) return;
-            Items.Remove(item);
+            if (Items.Contains(item)) Items.Remove(item);
             Manager?.RaiseDockTabClosed(this, e);
         }
 

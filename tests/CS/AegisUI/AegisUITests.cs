@@ -47,7 +47,8 @@ namespace AegisUITests
                 Press(selector, Localizable.Controls.Licensing.ReadOnly.ReadOnlyOptionSelector.str_EnterReadOnlyModeThisTimeOnly);
                 Press(selector, Localizable.Controls.Licensing.ReadOnly.ReadOnlyOptionSelector.str_EnterReadOnlyModeAutomaticallyOnStartup);
 
-                Assert.Equal(new[] { true, false }, requests);
+                // Only "automatically on startup" makes read-only mode the default.
+                Assert.Equal(new[] { false, true }, requests);
             }
         }
 

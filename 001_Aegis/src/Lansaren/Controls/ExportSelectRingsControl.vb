@@ -9,7 +9,7 @@ Imports Lansaren.Data.Reports
 Namespace Lansaren.Controls
 Public Class ExportSelectRingsControl
 
-    Private Sub DisplayRingsTree_CellCheckChanged(ByVal sender As Object, ByVal e As DevComponents.AdvTree.AdvTreeCellEventArgs)
+    Private Sub DisplayRingsTree_CellCheckChanged(ByVal sender As Object, ByVal e As DevComponents.AdvTree.AdvTreeCellEventArgs) Handles DisplayRingsTree.CellCheckChanged
 
         ' Tree events can arrive before SetController has run, so nothing is forwarded until then.
         If _controller Is Nothing Then

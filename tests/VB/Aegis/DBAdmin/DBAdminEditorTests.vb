@@ -31,6 +31,23 @@ Namespace Aegis.DBAdmin
                           saved.Primers.Count, saved.Detonators.Count, saved.DrillRigs.Count})
         End Sub
 
+        <Fact>
+        Public Sub EditorTabsCloseWithCloseAllAndWithTheWindow()
+            Using window = OpenWindow()
+                Dim manager = Member(Of DevComponents.DotNetBar.DotNetBarManager)(window, "DotNetBarManager1")
+                Click(window, "ExplosivesAddToolStripMenuItem")
+                Click(window, "btn_close_all")
+                Assert.Empty(manager.Bars)
+                Assert.Empty(window.MdiChildren)
+                ' Closed with an editor open, the window asks whether to save the new item: No.
+                Click(window, "ExplosivesAddToolStripMenuItem")
+                TestUIThread.Answering(window, Sub(prompt) prompt.Controls.OfType(Of Button)().Single(Function(b) b.Text = "No").PerformClick(),
+                                       Sub() Click(window, "btn_close_window"))
+                Assert.False(window.Visible)
+                Assert.Empty(manager.Bars)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace

@@ -3,7 +3,10 @@ Imports System.Xml.Linq
 Imports UU_IO.DXF
 Imports UUBase.Common.Core
 Imports UUBase.Common.Math.Geometry
+Imports UUBase.Common.Math.Units
 Imports AegisProject = Aegis.Project
+Imports Newtonsoft.Json.Linq
+Imports Tests.Aegis.MainWindow
 
 Namespace Aegis.ImportExport
 
@@ -46,39 +49,57 @@ Namespace Aegis.ImportExport
             Return project
         End Function
 
+        ''' <summary>The main window's private command (its context-menu actions reach it only under hidden command names).</summary>
+        Private Shared Sub Run(window As Global.Aegis.Main, command As String, ParamArray arguments As Object())
+            GetType(Global.Aegis.Main).GetMethod(command, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(window, arguments)
+        End Sub
+
+        ''' <summary>The save dialog answered as the user does: the file type picked, the file's path typed, Save pressed.</summary>
+        Private Shared Sub Save(dialog As Form, fileType As String, file As String)
+            Dim boxes = dialog.Controls.OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox)).ToList()
+            Dim types = boxes.Single(Function(c) c.Items.Count > 0)
+            types.SelectedIndex = types.Items.Cast(Of Object)().ToList().FindIndex(Function(t) t.ToString().StartsWith(fileType))
+            boxes.Single(Function(c) c IsNot types).Text = file
+            dialog.Controls.OfType(Of Button)().Single(Function(b) b.Text = "Save").PerformClick()
+        End Sub
+
         <Fact>
-        Public Sub RingsExportedToIredesDrillPlansReadBackWithTheirCollarsAndToes()
-            Dim ringSet As Global.Aegis.RingSet = Nothing
-            NewProjectWithRingSet(ringSet)
+        Public Sub RingSetExportedFromTheRibbonToIredesDrillPlansWithItsNavHolesBesideAVoid()
             Dim folder = Path.GetDirectoryName(TempFile("x"))
             Try
-                ' As the ring-set handler does: its rings gathered into an IREDES stope for the export window,
-                ' which writes one drill plan per ring checked to the folder given when OK is pressed.
-                Dim settings As New Global.Aegis.GlobalSettings() With {.ActiveProject = ringSet.Scenario.Project}
-                Dim stope As New Global.IREDES.Core.Stope(ringSet.ID) With {
-                    .Drill = New Global.IREDES.Core.Drill(ringSet.Drill.Manufacturer, ringSet.Drill.ID, CType(ringSet.Drill.IREDESTransformation, Global.IREDES.Core.Ring.Transformation))}
-                For Each re In ringSet.RingEntities
-                    stope.Rings.Add(Global.Aegis.RingEntityExtensions.ToIREDESRing(re))
-                Next
-                Using form As New Global.Aegis.UI.IREDESOutput(New List(Of Global.IREDES.Core.Stope) From {stope}, Color.White, Color.White, settings)
-                    form.Controls.Find("OutputFolderTextBox", True).Single().Text = folder
-                    CType(form.Controls.Find("RingTreeView", True).Single(), TreeView).Nodes(0).Checked = True
-                    form.GetType().GetMethod("OKButton_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form, {form, EventArgs.Empty})
-                End Using
-                For Each re In ringSet.RingEntities
-                    Dim read = XDocument.Load(Directory.GetFiles(folder, "*.xml").Single(Function(f) Path.GetFileNameWithoutExtension(f).Contains(re.Id)))
-                    Dim holes = read.Descendants().Where(Function(e) e.Name.LocalName = "Hole").ToList()
-                    Assert.Equal(re.Ring.Holes.Count, holes.Count)
-                    For Each hole In re.Ring.Holes
-                        Dim node = holes.Single(Function(e) e.Elements().First(Function(c) c.Name.LocalName = "Name").Value = hole.Id)
-                        Dim pointOf = Function(tag As String)
-                                          Dim pos = node.Elements().First(Function(c) c.Name.LocalName = tag).Elements().Select(Function(c) Double.Parse(c.Value, Globalization.CultureInfo.InvariantCulture)).ToArray()
+                Using window As New RibbonWindow()
+                    ' The rings' holes are drilled from a pivot below them, as the program drills them.
+                    For Each re In window.RingSet.RingEntities
+                        re.Ring.PivotPoints.Add(New Point3(2, re.Ring.Holes(0).Collar.y, -1.5))
+                    Next
+                    ' The export window: NAV holes included, the output folder typed, the ring set's rings ticked, OK.
+                    TestUIThread.Answering(window.Main,
+                              Sub(form)
+                                  form.Controls.Find("IncludeNAVHolesCheckbox", True).OfType(Of CheckBox)().Single().Checked = True
+                                  form.Controls.Find("OutputFolderTextBox", True).Single().Text = folder
+                                  CType(form.Controls.Find("RingTreeView", True).Single(), TreeView).Nodes(0).Checked = True
+                                  form.Controls.Find("OKButton", True).OfType(Of Button)().Single().PerformClick()
+                              End Sub,
+                              Sub() window.Item(Of DevComponents.DotNetBar.ButtonItem)("exportRingSetToIREDESButton").RaiseClick())
+                    For Each re In window.RingSet.RingEntities
+                        Dim read = XDocument.Load(Directory.GetFiles(folder, "*.xml").Single(Function(f) Path.GetFileNameWithoutExtension(f).Contains(re.Id)))
+                        Dim holes = read.Descendants().Where(Function(e) e.Name.LocalName = "Hole").ToDictionary(Function(e) e.Elements().First(Function(c) c.Name.LocalName = "Name").Value)
+                        Dim pointOf = Function(hole As XElement, tag As String)
+                                          Dim pos = hole.Elements().First(Function(c) c.Name.LocalName = tag).Elements().Select(Function(c) Double.Parse(c.Value, Globalization.CultureInfo.InvariantCulture)).ToArray()
                                           Return New Point3(pos(0), pos(1), pos(2))
                                       End Function
-                        Assert.True(pointOf("StartPoint").EffectivelyEquals(hole.Collar, 0.001), hole.Id & " collar")
-                        Assert.True(pointOf("EndPoint").EffectivelyEquals(hole.Toe, 0.001), hole.Id & " toe")
+                        For Each hole In re.Ring.Holes
+                            Assert.True(pointOf(holes(hole.Id), "StartPoint").EffectivelyEquals(hole.Collar, 0.001), hole.Id & " collar")
+                            Assert.True(pointOf(holes(hole.Id), "EndPoint").EffectivelyEquals(hole.Toe, 0.001), hole.Id & " toe")
+                        Next
+                        ' The NAV holes stand about the ring's reference-line point: front and back a metre either side of
+                        ' the ring, left and right on the void's walls across it.
+                        Dim y = re.Ring.Holes(0).Collar.y
+                        Assert.Equal({y - 1, y + 1, -5, 10}, {pointOf(holes("FS"), "StartPoint").y, pointOf(holes("BS"), "StartPoint").y, pointOf(holes("LEFT"), "StartPoint").x, pointOf(holes("RIGHT"), "StartPoint").x})
+                        Assert.Equal(re.Ring.Holes.Count + 4, holes.Count)
                     Next
-                Next
+                    Assert.Equal(window.RingSet.RingEntities.Count, Directory.GetFiles(folder, "*_NAV.dxf").Length)
+                End Using
             Finally
                 Directory.Delete(folder, True)
             End Try
@@ -105,6 +126,145 @@ Namespace Aegis.ImportExport
                 Next
             Finally
                 Directory.Delete(Path.GetDirectoryName(file), True)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub LaserLinesExportedToSurpacStringsFromTheirWindowOnANewInstallation()
+            Dim file = TempFile("laser.str")
+            ' A new installation has no settings folder beside the program yet.
+            If Directory.Exists(Global.Aegis.ProjectConstants.DefaultSettingsFolderPath) Then Directory.Delete(Global.Aegis.ProjectConstants.DefaultSettingsFolderPath, True)
+            Try
+                Using window As New RibbonWindow()
+                    Dim editable As Boolean
+                    ' The laser lines' window: the offsets and the file typed, OK.
+                    TestUIThread.Answering(window.Main,
+                              Sub(form)
+                                  CType(form.Controls.Find("dui_LaserOffsetHorizontal", True).Single(), Global.CalteNor.DoubleUnitInput3).BaseValue = 1.5
+                                  CType(form.Controls.Find("dui_LaserOffsetVertical", True).Single(), Global.CalteNor.DoubleUnitInput3).BaseValue = 2
+                                  form.Controls.Find("TextBoxXFilename", True).Single().Text = file
+                                  ' Dump correction makes the pivot distance editable (the rings stand upright: it moves nothing).
+                                  form.Controls.Find("chkbox_UseDumpCorrectionFactor", True).OfType(Of CheckBox)().Single().Checked = True
+                                  editable = Not CType(form.Controls.Find("dui_DumpRingPivotDistance", True).Single(), Global.CalteNor.DoubleUnitInput3).IsInputReadOnly
+                                  form.Controls.Find("OKButton", True).OfType(Of Button)().Single().PerformClick()
+                              End Sub,
+                              Sub() Run(window.Main, "ExportLaserLines", window.RingSet))
+                    ' Written in the project's units, read back in metres.
+                    Dim reader As New Global.UU_IO.Surpac.Readers.StringFileReader(file, If(window.Settings.ActiveProject.Metric, Nothing, New LengthConverter(Length.Unit.metre, Length.Unit.foot)))
+                    reader.Read()
+                    Assert.True(editable)
+                    ' Each ring's line across the drive, moved 1.5 m along the ring's normal and 2 m up.
+                    Assert.Equal(window.RingSet.RingEntities.Count, reader.Strings.Count)
+                    For i = 0 To reader.Strings.Count - 1
+                        Dim y = window.RingSet.RingEntities(i).Ring.Holes(0).Collar.y + 1.5
+                        Assert.True(reader.Strings(i).points.All(Function(p) System.Math.Abs(p.y - y) < 0.001 AndAlso System.Math.Abs(p.z - 2) < 0.001), "ring " & i)
+                    Next
+                End Using
+            Finally
+                Directory.Delete(Path.GetDirectoryName(file), True)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub HoleToesExportedToTheDxfFileChosenInTheSaveDialog()
+            Dim file = TempFile("toes.dxf")
+            Try
+                Using window As New RibbonWindow()
+                    TestUIThread.Answering(window.Main, Sub(dialog) Save(dialog, "DXF", file), Sub() Run(window.Main, "ExportHoleToes", window.RingSet))
+                    Dim document As New DXFDocument()
+                    document.Read(file)
+                    ' Written in the project's units.
+                    Dim scale = If(window.Settings.ActiveProject.Metric, 1, Length.Convert(1, Length.Unit.metre, Length.Unit.foot))
+                    Dim toes = window.RingSet.GetHoles().Select(Function(h) New Point3(h.Toe.x * scale, h.Toe.y * scale, h.Toe.z * scale)).ToList()
+                    Dim points = document.Sections(DXFDocument.ENTITIES).Points
+                    Assert.Equal(toes.Count, points.Count)
+                    For i = 0 To toes.Count - 1
+                        Assert.True(New Point3(points(i).X, points(i).Y, points(i).Z).EffectivelyEquals(toes(i), 0.000001), "toe " & i)
+                    Next
+                End Using
+            Finally
+                Directory.Delete(Path.GetDirectoryName(file), True)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub RingsTickedInTheUploadWizardReachTheDrillingDataService()
+            ' The service's replacement on a free port of this machine, with its user and one site.
+            Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            probe.Start()
+            Dim port = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
+            probe.Stop()
+            Using service As New LansarenStub.LansarenServiceHost(port, New Dictionary(Of String, String) From {{"driller", "s3cret"}}, "/token"),
+                  web As New Net.WebClient()
+                Dim token = JObject.Parse(web.UploadString(service.BaseUrl & "/token", "grant_type=password&username=driller&password=s3cret")).Value(Of String)("access_token")
+                web.Headers(Net.HttpRequestHeader.Authorization) = "Bearer " & token
+                web.Headers(Net.HttpRequestHeader.ContentType) = "application/json"
+                Dim site = JObject.Parse(web.UploadString(service.BaseUrl & "/sites", "{""name"": ""North""}"))
+                WithClientSettings(service.BaseUrl,
+                    Sub()
+                        Using window As New RibbonWindow()
+                            ' The wizard from the ring set's context menu: signed in, the site picked, each ring ticked, Upload, Close.
+                            TestUIThread.Answering(window.Main,
+                                Sub(wizard)
+                                    Dim steps = RibbonWindow.Inner(Of DevComponents.DotNetBar.Wizard)(wizard)
+                                    wizard.Controls.Find("UsernameTextbox", True).Single().Text = "driller"
+                                    wizard.Controls.Find("PasswordTextbox", True).Single().Text = "s3cret"
+                                    wizard.Controls.Find("SignInOutButton", True).OfType(Of Button)().Single().PerformClick()
+                                    Dim sites = wizard.Controls.Find("SiteCombobox", True).OfType(Of ComboBox)().Single()
+                                    Dim north = Function() sites.Items.OfType(Of DevComponents.DotNetBar.ComboBoxItem)().FirstOrDefault(Function(i) i.Text = "North")
+                                    TestUIThread.WaitFor(Function() steps.NextButtonControl.Enabled AndAlso north() IsNot Nothing)
+                                    steps.NextButtonControl.PerformClick()
+                                    sites.SelectedItem = north()
+                                    For Each ring As DevComponents.AdvTree.Node In RibbonWindow.Inner(Of Global.Aegis.SelectableRingsStopesTree)(wizard).Nodes
+                                        ring.Cells(1).Checked = True
+                                    Next
+                                    Assert.True(steps.NextButtonControl.Enabled)
+                                    steps.NextButtonControl.PerformClick()
+                                    Dim upload = CType(wizard.GetType().GetProperty("_controller", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(wizard), Global.Aegis.Lansaren.Controllers.LansarenUploadController)
+                                    TestUIThread.WaitFor(Function() upload.ExportResults.Count = 2)
+                                    steps.FinishButtonControl.PerformClick()
+                                End Sub,
+                                Sub() Run(window.Main, "ProjectTreeControl_NodeActionInvoked", Nothing, New Global.ProjectTree.ProjectTreeNodeEventArgs({New Global.Aegis.RingSetNode(window.RingSet, window.Settings.ActiveProject)}, Global.Aegis.RingSetNode.UPLOAD_STOPE_TO_LANSAREN_COMMAND)))
+                            ' The wizard's site list goes on refreshing itself (see the README): that work is left unrun.
+                            TestUIThread.Abandon()
+                        End Using
+                    End Sub)
+                ' The ring set is a drive of the site, each ring of the drive holding its holes.
+                Dim drive = JArray.Parse(web.DownloadString(service.BaseUrl & "/drives")).Single()
+                Assert.Equal({"Stope 1", site("id").ToString()}, {drive("name").ToString(), drive("siteId").ToString()})
+                Dim rings = JArray.Parse(web.DownloadString(service.BaseUrl & "/rings"))
+                Assert.Equal({"R1", "R2"}, rings.Select(Function(r) r("name").ToString()))
+                For Each ring In rings
+                    Assert.Equal(drive("id").ToString(), ring("driveId").ToString())
+                    Assert.Equal({"H1", "H2", "H3"}, ring("holes").Select(Function(h) h("name").ToString()))
+                    Assert.All(ring("holes"), Sub(h) Assert.Equal(10, h.Value(Of Double)("targetLength"), 6))
+                Next
+            End Using
+            Global.Lansaren.Api.Services.LansarenService.AuthenticationService.ClearCredentials()
+        End Sub
+
+        ''' <summary>
+        ''' The drilling-data client's settings (read at each call) pointed at the service while the action runs: they
+        ''' are put in the application settings that this test run has read.
+        ''' </summary>
+        Private Shared Sub WithClientSettings(url As String, action As Action)
+            Dim settings = Configuration.ConfigurationManager.AppSettings
+            Dim locked = GetType(Specialized.NameObjectCollectionBase).GetProperty("IsReadOnly", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Dim added As New Dictionary(Of String, String) From {{"ExactareApiUrl", url}, {"ExactareSuffixAccessTokenUrl", "/token"}}
+            For Each collection In {"Sites", "Drives", "Rings", "Holes"}
+                added("Exactare" & collection & "Uri") = "/" & collection.ToLowerInvariant()
+            Next
+            locked.SetValue(settings, False)
+            Try
+                For Each setting In added
+                    settings(setting.Key) = setting.Value
+                Next
+                action()
+            Finally
+                For Each setting In added
+                    settings.Remove(setting.Key)
+                Next
+                locked.SetValue(settings, True)
             End Try
         End Sub
 

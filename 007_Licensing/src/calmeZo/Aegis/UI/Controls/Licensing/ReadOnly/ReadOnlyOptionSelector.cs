@@ -33,14 +33,14 @@ namespace calmeZo.Aegis.UI.Controls.Licensing.ReadOnly
 
         private void OptionButton_Click(object sender, EventArgs e)
         {
-            // The "this time only" button raises the event with true.
-            OnReadOnlyModeRequested?.Invoke(this, new ReadOnlyModeRequestEventArgs(true));
+            // The "this time only" button asks for read-only mode without making it the default.
+            OnReadOnlyModeRequested?.Invoke(this, new ReadOnlyModeRequestEventArgs(false));
         }
 
         private void RadioButtonOption_Click(object sender, EventArgs e)
         {
-            // The "automatically on startup" button raises the event with false.
-            OnReadOnlyModeRequested?.Invoke(this, new ReadOnlyModeRequestEventArgs(false));
+            // The "automatically on startup" button makes read-only mode the default.
+            OnReadOnlyModeRequested?.Invoke(this, new ReadOnlyModeRequestEventArgs(true));
         }
 
         protected override void Dispose(bool disposing)

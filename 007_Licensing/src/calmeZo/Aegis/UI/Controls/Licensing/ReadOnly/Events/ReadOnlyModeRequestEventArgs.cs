@@ -5,8 +5,8 @@ namespace calmeZo.Aegis.UI.Controls.Licensing.ReadOnly.Events
     public class ReadOnlyModeRequestEventArgs : System.EventArgs
     {
         /// <summary>
-        /// Set only from inside the class. The selector passes true for "this time only" and false
-        /// for "automatically on startup".
+        /// Set only from inside the class. The selector passes true for "automatically on startup" and
+        /// false for "this time only".
         /// </summary>
         public bool ReadOnlyModeByDefault { get; private set; }
 
