@@ -72,6 +72,8 @@ Namespace Aegis
             Dim waited = Stopwatch.StartNew()
             Using timer As New Timer() With {.Interval = 50}
                 AddHandler timer.Tick, Sub(s, e)
+                                           ' A window's message loop may have put in a context of its own.
+                                           Enter()
                                            RunPosted()
                                            ' A window that its answer left open is closed after a minute.
                                            If waited.Elapsed.TotalSeconds > 60 Then answered.ToList().ForEach(Sub(f) f.Close())
@@ -79,7 +81,6 @@ Namespace Aegis
                                                answer(f)
                                            Next
                                        End Sub
-                Enter()
                 timer.Start()
                 command()
             End Using

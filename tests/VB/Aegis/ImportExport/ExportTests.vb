@@ -203,30 +203,33 @@ Namespace Aegis.ImportExport
                 WithClientSettings(service.BaseUrl,
                     Sub()
                         Using window As New RibbonWindow()
-                            ' The wizard from the ring set's context menu: signed in, the site picked, each ring ticked, Upload, Close.
-                            TestUIThread.Answering(window.Main,
-                                Sub(wizard)
-                                    Dim steps = RibbonWindow.Inner(Of DevComponents.DotNetBar.Wizard)(wizard)
-                                    wizard.Controls.Find("UsernameTextbox", True).Single().Text = "driller"
-                                    wizard.Controls.Find("PasswordTextbox", True).Single().Text = "s3cret"
-                                    wizard.Controls.Find("SignInOutButton", True).OfType(Of Button)().Single().PerformClick()
-                                    Dim sites = wizard.Controls.Find("SiteCombobox", True).OfType(Of ComboBox)().Single()
-                                    Dim north = Function() sites.Items.OfType(Of DevComponents.DotNetBar.ComboBoxItem)().FirstOrDefault(Function(i) i.Text = "North")
-                                    TestUIThread.WaitFor(Function() steps.NextButtonControl.Enabled AndAlso north() IsNot Nothing)
-                                    steps.NextButtonControl.PerformClick()
-                                    sites.SelectedItem = north()
-                                    For Each ring As DevComponents.AdvTree.Node In RibbonWindow.Inner(Of Global.Aegis.SelectableRingsStopesTree)(wizard).Nodes
-                                        ring.Cells(1).Checked = True
-                                    Next
-                                    Assert.True(steps.NextButtonControl.Enabled)
-                                    steps.NextButtonControl.PerformClick()
-                                    Dim upload = CType(wizard.GetType().GetProperty("_controller", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(wizard), Global.Aegis.Lansaren.Controllers.LansarenUploadController)
-                                    TestUIThread.WaitFor(Function() upload.ExportResults.Count = 2)
-                                    steps.FinishButtonControl.PerformClick()
-                                End Sub,
-                                Sub() Run(window.Main, "ProjectTreeControl_NodeActionInvoked", Nothing, New Global.ProjectTree.ProjectTreeNodeEventArgs({New Global.Aegis.RingSetNode(window.RingSet, window.Settings.ActiveProject)}, Global.Aegis.RingSetNode.UPLOAD_STOPE_TO_LANSAREN_COMMAND)))
-                            ' The wizard's site list goes on refreshing itself (see the README): that work is left unrun.
-                            TestUIThread.Abandon()
+                            Try
+                                ' The wizard from the ring set's context menu: signed in, the site picked, each ring ticked, Upload, Close.
+                                TestUIThread.Answering(window.Main,
+                                    Sub(wizard)
+                                        Dim steps = RibbonWindow.Inner(Of DevComponents.DotNetBar.Wizard)(wizard)
+                                        wizard.Controls.Find("UsernameTextbox", True).Single().Text = "driller"
+                                        wizard.Controls.Find("PasswordTextbox", True).Single().Text = "s3cret"
+                                        wizard.Controls.Find("SignInOutButton", True).OfType(Of Button)().Single().PerformClick()
+                                        Dim sites = wizard.Controls.Find("SiteCombobox", True).OfType(Of ComboBox)().Single()
+                                        Dim north = Function() sites.Items.OfType(Of DevComponents.DotNetBar.ComboBoxItem)().FirstOrDefault(Function(i) i.Text = "North")
+                                        TestUIThread.WaitFor(Function() steps.NextButtonControl.Enabled AndAlso north() IsNot Nothing)
+                                        steps.NextButtonControl.PerformClick()
+                                        sites.SelectedItem = north()
+                                        For Each ring As DevComponents.AdvTree.Node In RibbonWindow.Inner(Of Global.Aegis.SelectableRingsStopesTree)(wizard).Nodes
+                                            ring.Cells(1).Checked = True
+                                        Next
+                                        Assert.True(steps.NextButtonControl.Enabled)
+                                        steps.NextButtonControl.PerformClick()
+                                        Dim upload = CType(wizard.GetType().GetProperty("_controller", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(wizard), Global.Aegis.Lansaren.Controllers.LansarenUploadController)
+                                        TestUIThread.WaitFor(Function() upload.ExportResults.Count = 2)
+                                        steps.FinishButtonControl.PerformClick()
+                                    End Sub,
+                                    Sub() Run(window.Main, "ProjectTreeControl_NodeActionInvoked", Nothing, New Global.ProjectTree.ProjectTreeNodeEventArgs({New Global.Aegis.RingSetNode(window.RingSet, window.Settings.ActiveProject)}, Global.Aegis.RingSetNode.UPLOAD_STOPE_TO_LANSAREN_COMMAND)))
+                            Finally
+                                ' The wizard's site list goes on refreshing itself (see the README): that work is left unrun.
+                                TestUIThread.Abandon()
+                            End Try
                         End Using
                     End Sub)
                 ' The ring set is a drive of the site, each ring of the drive holding its holes.
