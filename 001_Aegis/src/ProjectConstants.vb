@@ -79,7 +79,7 @@ Public NotInheritable Class ProjectConstants
     End Sub
 
 
-    ' What the project, its settings and their backup read and write (issue 33): extensions, the
+    ' What the project, its settings and their backup read and write: extensions, the
     ' data root's folders and the user's settings files.
 
     Public Const ProjectFileExtension As String = ".aegisp"
@@ -218,7 +218,7 @@ Public NotInheritable Class ProjectConstants
         End Get
     End Property
 
-    ' What the database window reads and writes (issue 32): angular convention files, their
+    ' What the database window reads and writes: angular convention files, their
     ' folder under the data root, and the module a command asks the licence for.
 
     Public Const ConverterFileExtension As String = ".aegisconverter"
@@ -249,7 +249,7 @@ Public NotInheritable Class ProjectConstants
     ''' <summary>The embedded resource holding the key that signs dongle licences; it is not part of this build.</summary>
     Public Const DatabaseZipPasswordFilename As String = "Aegis.DongleLicenseKey.zip"
 
-    ' Import and export (issue 35): the file kinds the mesh, string, point and surveyed-hole screens
+    ' Import and export: the file kinds the mesh, string, point and surveyed-hole screens
     ' read and write, and the folders their options and models are kept in.
 
     Public Const Mesh_DatamineFileExtension As String = ".dm"

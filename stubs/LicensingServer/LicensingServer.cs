@@ -20,11 +20,15 @@ namespace LicensingServer
     /// </summary>
     public sealed class RefusingLicensingServer : IDisposable
     {
-        private readonly TcpListener _listener = new TcpListener(IPAddress.Loopback, 0);
+        private readonly TcpListener _listener;
         private readonly X509Certificate2 _certificate;
 
-        public RefusingLicensingServer()
+        /// <summary>
+        /// Listens on the given port, or on a free one when none is given.
+        /// </summary>
+        public RefusingLicensingServer(int port = 0)
         {
+            _listener = new TcpListener(IPAddress.Loopback, port);
             using (var stream = typeof(RefusingLicensingServer).Assembly.GetManifestResourceStream("localhost.pfx"))
             {
                 var data = new byte[stream.Length];

@@ -1,6 +1,6 @@
 Namespace My.Resources
 
-    ' Strings of the ring-design, mesh-tool, timing and other forms (issue 36), under plain keys.
+    ' Strings of the ring-design, mesh-tool, timing and other forms, under plain keys.
     Partial Public Class UI_Strings
 
         Public Shared ReadOnly Property Plane_DefautName() As String

@@ -1,6 +1,6 @@
 Namespace My.Resources
 
-    ' Strings of the licensing managers and the dongle dialog (issue 31), under plain keys.
+    ' Strings of the licensing managers and the dongle dialog, under plain keys.
     Partial Public Class UI_Strings
 
         Public Shared ReadOnly Property FiveWarningsBeforeLicenseExpire() As String

@@ -1,6 +1,6 @@
 Namespace My.Resources
 
-    ' Strings of the main window and its galleries (issue 36), under plain keys.
+    ' Strings of the main window and its galleries, under plain keys.
     Partial Public Class UI_Strings
 
         Public Shared ReadOnly Property str_Gallery_New_Item() As String

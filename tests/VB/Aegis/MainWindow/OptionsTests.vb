@@ -14,12 +14,14 @@ Namespace Aegis.MainWindow
         Public Sub ThemePresetPickedInThePreferencesIsUndoneByCancel()
             Using window As New RibbonWindow()
                 Dim before = window.Settings.Theme.ViewportTopColor
-                Assert.NotEqual(Color.DimGray, before)
+                ' A preset that differs from the starting theme, whichever that is.
+                Dim presets = {Tuple.Create("darkPresetButton", Global.Aegis.Theme.Dark), Tuple.Create("classicPresetButton", Global.Aegis.Theme.Classic)}
+                Dim preset = presets.First(Function(p) p.Item2.ViewportTopColor.ToArgb() <> before.ToArgb())
                 Dim form = window.Click(Of Global.Aegis.Preferences)("btnApplicationPreferences")
-                Press(form, "darkPresetButton")
-                Assert.Equal(Color.DimGray, window.Settings.Theme.ViewportTopColor)
+                Press(form, preset.Item1)
+                Assert.Equal(preset.Item2.ViewportTopColor.ToArgb(), window.Settings.Theme.ViewportTopColor.ToArgb())
                 Press(form, "abortButton")
-                Assert.Equal(before, window.Settings.Theme.ViewportTopColor)
+                Assert.Equal(before.ToArgb(), window.Settings.Theme.ViewportTopColor.ToArgb())
             End Using
         End Sub
 

@@ -1,6 +1,6 @@
 Namespace My.Resources
 
-    ' Strings of the project model, its commands and the settings backup (issue 33), under plain keys.
+    ' Strings of the project model, its commands and the settings backup, under plain keys.
     Partial Public Class UI_Strings
 
         Public Shared ReadOnly Property CannotExecuteCommand() As String

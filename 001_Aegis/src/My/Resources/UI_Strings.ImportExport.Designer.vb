@@ -1,6 +1,6 @@
 Namespace My.Resources
 
-    ' Strings of the import, export, analysis and report screens (issue 35), under plain keys.
+    ' Strings of the import, export, analysis and report screens, under plain keys.
     Partial Public Class UI_Strings
 
         Public Shared ReadOnly Property String1113() As String
