@@ -82,10 +82,10 @@ Public Class WorkbookStartScreen
     End Sub
 
     Private Sub btn_reflection_Click(sender As Object, e As EventArgs) Handles btn_reflection.Click
-        Dim reflectionViewControl As ReflectionViewControl
+        Dim reflectionCalculatorView As ReflectionCalculatorView
 
-        reflectionViewControl = New ReflectionViewControl(_global)
-        RaiseEvent ControlOpened(reflectionViewControl)
+        reflectionCalculatorView = New ReflectionCalculatorView(_global)
+        RaiseEvent ControlOpened(reflectionCalculatorView)
 
     End Sub
 
