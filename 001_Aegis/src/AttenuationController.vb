@@ -398,10 +398,10 @@ Public Class AttenuationController
         _attenuationModel = New AttenuationModel(_rowBindingList, _kValueOverlay, _kValueOverlayPressure, _bValueOverlay, _isSimpleDataEntry, _isPPVDataEntry, _isCustomDataEntry, True)
         If _attenuationModel.AttenuationLineData IsNot Nothing Then
             _attenuationModel.AttenuationLineData.DefaultCurve.KValue = _kValue
-            _attenuationModel.AttenuationLineData.DefaultCurve.BValue = -_bValue
+            _attenuationModel.AttenuationLineData.DefaultCurve.BValue = _bValue
             _attenuationModel.AttenuationLineData.Rock = _rock
         End If
-        _attenuationModel.OverlayAttenuationLineData.DefaultCurve.BValue = -_bValueOverlay
+        _attenuationModel.OverlayAttenuationLineData.DefaultCurve.BValue = _bValueOverlay
 
         MyBase.UpdateCalculations()
         OnPropertyChanged(NameOf(KValue))

@@ -21,6 +21,28 @@ Namespace Aegis.Forms
             End Using
         End Sub
 
+        <Fact>
+        Public Sub RockStrengthPresetsSlopeGivesTheStressAtTheFreeFaceAndTheWorkbookKeepsIt()
+            ' As the calculator's pickers and inputs set its controller: the database's explosive and rock, an 89 mm
+            ' hole on a 2.5 m burden, and the medium rock-strength class, whose slope the preset gives.
+            Dim repository As New Global.UUBase.Data.Core.Files.CompressedFlatFileRepositoryService(Global.Aegis.ProjectConstants.DefaultDatabasePath)
+            repository.Load()
+            Dim controller As New Global.Aegis.ReflectionController()
+            controller.SelectedExplosive = repository.Explosives.Items.First()
+            controller.SelectedRock = repository.Rocks.Items.First()
+            controller.PatternController.HoleDiameter = 0.089
+            controller.PatternController.Burden = 2.5
+            controller.PatternController.Spacing = 3.0
+            controller.SelectedRockTypeIndex = Global.Aegis.RockStrengthPresets.RockStrengthType.Medium
+
+            Assert.InRange(controller.AttenuationSlope, 1.05, 1.15)
+            Assert.NotNull(controller.ReflectionModel)
+            Assert.True(controller.ExpectedStressAtFreeFace > 0)
+
+            Dim kept = Global.Aegis.Serialization.ReflectionCalculatorDP.LoadFromDataPackage(Global.Aegis.Serialization.ReflectionCalculatorDP.GetDataPackage(controller))
+            Assert.Equal(controller.ExpectedStressAtFreeFace, kept.ExpectedStressAtFreeFace, 9)
+        End Sub
+
     End Class
 
 End Namespace

@@ -47,19 +47,19 @@ Namespace UUBase.CoreEntities
         <Fact>
         Public Sub AttenuationCurveStartsAtTheWallPressureAndReflectsFromTheFreeFace()
             Dim rock = BreakTests.Rock()
-            Dim model = AttenuationReflectionFactory.ConstructReflectionModel(New BasicPattern(0.089, 3.0, 2.0), rock, Loaded(), True, -1.5)
+            Dim model = AttenuationReflectionFactory.ConstructReflectionModel(New BasicPattern(0.089, 3.0, 2.0), rock, Loaded(), True, 1.5)
             Dim curve = model.ReflectionLine.DefaultCurve
             Assert.Equal(model.UnitCharge.Explosive.ThermoChemicalPressure, curve.getStressAt(curve.SDBoreholeWall), 6)
             Assert.Equal(2.0 / System.Math.Sqrt(model.UnitCharge.Weight), curve.FreeFace, 9)
             Assert.Equal(10.0, curve.getStressAt(model.ReflectionLine.STSIntersect), 6)
             Dim depth = model.ReflectionLine.STSIntersectFromFreeFace
             Assert.Equal(10.0, model.ReflectionLine.ReflectionCurve.getStressAt(curve.FreeFace + depth), 6)
-            Dim near = AttenuationReflectionFactory.ConstructReflectionModel(New BasicPattern(0.089, 1.0, 0.5), rock, Loaded(), True, -1.5)
+            Dim near = AttenuationReflectionFactory.ConstructReflectionModel(New BasicPattern(0.089, 1.0, 0.5), rock, Loaded(), True, 1.5)
             Assert.True(near.ReflectionLine.DTSIntersectFromFreeFace > 0)
             Assert.Equal(near.HyperbolicBreak.BreakArea * rock.Density, near.HyperbolicBreak.Tonnage, 9)
             Assert.True(near.HyperbolicBreak.Tonnage > 0)
             Assert.Equal(1000.0 / rock.CalculateRockImpedance(), model.StressToVelocity(1), 12)
-            Assert.Null(AttenuationReflectionFactory.ConstructReflectionModel(New BasicPattern(0.089, 3.0, 2.0), rock, Loaded(), True, 0.5))
+            Assert.Null(AttenuationReflectionFactory.ConstructReflectionModel(New BasicPattern(0.089, 3.0, 2.0), rock, Loaded(), True, -0.5))
         End Sub
 
         <Fact>

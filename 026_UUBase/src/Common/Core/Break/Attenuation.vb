@@ -4,7 +4,7 @@ Namespace Common.Core.Break
 
     ''' <summary>
     ''' A stress attenuation curve: the peak stress (MPa) at a scaled distance SD from a charge,
-    ''' K·SD^B (B below zero). SDBoreholeWall and FreeFace are the scaled distances of the hole's wall
+    ''' K·SD^-B (B the attenuation slope, above zero as the program's slopes are). SDBoreholeWall and FreeFace are the scaled distances of the hole's wall
     ''' and of the free face, FreeFaceStress the stress reaching the free face.
     ''' </summary>
     Public Class AttenuationCurve
@@ -27,7 +27,7 @@ Namespace Common.Core.Break
         ''' <summary>The stress at the scaled distance (MPa).</summary>
         Public Function getStressAt(scaledDistance As Double) As Double
             If Not (scaledDistance > 0) Then Return Double.NaN
-            Return KValue * System.Math.Pow(scaledDistance, BValue)
+            Return KValue * System.Math.Pow(scaledDistance, -BValue)
         End Function
 
         ''' <summary>The stress at the scaled distance in pascals.</summary>
@@ -37,8 +37,8 @@ Namespace Common.Core.Break
 
         ''' <summary>The scaled distance at which the stress falls to the given stress (MPa); NaN when it never does.</summary>
         Public Function getScaledDistanceAt(stress As Double) As Double
-            If Not (stress > 0) OrElse Not (KValue > 0) OrElse BValue >= 0 Then Return Double.NaN
-            Return System.Math.Pow(stress / KValue, 1 / BValue)
+            If Not (stress > 0) OrElse Not (KValue > 0) OrElse BValue <= 0 Then Return Double.NaN
+            Return System.Math.Pow(stress / KValue, -1 / BValue)
         End Function
 
         Public ReadOnly Property FreeFaceStress As Double
@@ -237,7 +237,7 @@ Namespace Common.Core.Break
 
     ''' <summary>
     ''' The stress waves of a charge of the pattern in the rock and what they break. The borehole
-    ''' wall takes the explosion pressure; from there the stress falls as SD^B (B the attenuation
+    ''' wall takes the explosion pressure; from there the stress falls as SD^-B (B the attenuation
     ''' slope), SD the distance over the square root of the charge's mass per metre (weight scaled)
     ''' or of its energy per metre in joules.
     ''' </summary>
@@ -252,7 +252,7 @@ Namespace Common.Core.Break
             Dim energyScale = System.Math.Sqrt(unitCharge.Energy * 1000000.0 / unitCharge.Length)
             Dim scale = If(isWeightScaled, weightScale, energyScale)
             Dim sdWall = wall / scale
-            Dim k = unitCharge.Explosive.ThermoChemicalPressure / System.Math.Pow(sdWall, attenuationSlope)
+            Dim k = unitCharge.Explosive.ThermoChemicalPressure * System.Math.Pow(sdWall, attenuationSlope)
             ReflectionLine = New AttenuationReflectionLine() With {
                 .Rock = unitCharge.Rock,
                 .DefaultCurve = New AttenuationCurve(k, attenuationSlope, sdWall, burden / scale),
@@ -296,10 +296,10 @@ Namespace Common.Core.Break
         Private Sub New()
         End Sub
 
-        ''' <summary>The model of the pattern, rock and explosive; Nothing when one is missing or the slope is not below zero.</summary>
+        ''' <summary>The model of the pattern, rock and explosive; Nothing when one is missing or the slope is not above zero.</summary>
         Public Shared Function ConstructReflectionModel(pattern As BasicPattern, rock As Rock, explosive As LoadedExplosive, isWeightScaled As Boolean, attenuationSlope As Double) As AttenuationReflectionModel2
             Dim unitCharge = UnitChargeFactory.ConstructUnitCharge(pattern, rock, explosive)
-            If unitCharge Is Nothing OrElse Not (attenuationSlope < 0) OrElse Not (unitCharge.Weight > 0) Then Return Nothing
+            If unitCharge Is Nothing OrElse Not (attenuationSlope > 0) OrElse Not (unitCharge.Weight > 0) Then Return Nothing
             Return New AttenuationReflectionModel2(unitCharge, isWeightScaled, attenuationSlope)
         End Function
 
