@@ -8,7 +8,7 @@ Public Class ExplosiveComboBox : Inherits CalteNor.ComboBoxWithRequiredInput
     Implements INotifyPropertyChanged
 
 #Region "Database Binding"
-    Private m_ExplosiveListItemObject As ExplosiveListItemObject = Nothing
+    Private m_ExplosiveListItemObject As New ExplosiveListItemObject(Nothing)
     Private m_ExplosiveListItemObjects As BindingList(Of ExplosiveListItemObject)
 #End Region
 
@@ -193,6 +193,7 @@ Public Class ExplosiveComboBox : Inherits CalteNor.ComboBoxWithRequiredInput
         End Get
         Set(ByVal value As String)
             Me.m_EmptyItemText = value
+            Me.m_ExplosiveListItemObject.EmptyExplosiveName = value
         End Set
     End Property
 #End Region

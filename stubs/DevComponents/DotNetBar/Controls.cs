@@ -393,6 +393,16 @@ namespace DevComponents.DotNetBar.Controls
 
         public event DataColumnEventHandler DataColumnCreated;
 
+        /// <summary>In an owner-draw mode the box draws each item's text itself; DrawItem handlers and derived boxes
+        /// draw over it.</summary>
+        protected override void OnDrawItem(DrawItemEventArgs e)
+        {
+            e.DrawBackground();
+            if (e.Index >= 0 && e.Index < Items.Count)
+                TextRenderer.DrawText(e.Graphics, GetItemText(Items[e.Index]), e.Font, e.Bounds, e.ForeColor, TextFormatFlags.Left | TextFormatFlags.VerticalCenter);
+            base.OnDrawItem(e);
+        }
+
         /// <summary>With columns named, builds the column tree over the data source, raising DataColumnCreated
         /// for each column.</summary>
         protected override void OnDataSourceChanged(EventArgs e)

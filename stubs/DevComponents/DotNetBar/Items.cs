@@ -89,6 +89,9 @@ namespace DevComponents.DotNetBar
 
         public void RecalcSize() { }
 
+        /// <summary>Lists and combo boxes that hold items show their text.</summary>
+        public override string ToString() => Text;
+
         void IItemOwner.ItemsChanged() { RootOwner()?.ItemsChanged(); }
 
         internal IItemOwner RootOwner()

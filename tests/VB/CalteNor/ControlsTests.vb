@@ -3,6 +3,7 @@ Imports CalteNor
 Imports CalteNor.Common.BindingComponents
 Imports DevComponents.DotNetBar
 Imports DevComponents.DotNetBar.Controls
+Imports UUBase.Common.Core
 Imports UUBase.Common.Math.Units
 
 Namespace CalteNor
@@ -168,6 +169,40 @@ Namespace CalteNor
             Assert.True(keys.ValidateCharacter("1", point, 1, 0))
             Assert.False(keys.ValidateCharacter("1" & point & "5", point, 3, 0))
             Assert.False(keys.ValidateCharacter("12", "a"c, 2, 0))
+        End Sub
+
+        <Fact>
+        Public Sub ExplosivePickerListsItsEmptyEntryFirstAndPicksOrAddsExplosives()
+            Dim anfo As New Explosive("ANFO", "ANFO", 850, 3.7, Nothing)
+            Dim emulsion As New Explosive("EMU", "Emulsion", 1150, 3.0, Nothing)
+            Dim picker As New ExplosiveComboBox() With {.EmptyItemText = "---"}
+            Using form = Host(picker)
+                picker.Initialize({emulsion, anfo}, True)
+                Assert.Equal({"---", "ANFO", "Emulsion"}, picker.Items.Cast(Of Object)().Select(Function(i) picker.GetItemText(i)))
+                picker.SelectEmptyExplosive()
+                Assert.True(picker.isEmptyExplosiveSelected)
+                Assert.Null(picker.SelectedExplosive)
+
+                picker.SelectedExplosive = emulsion
+                Assert.Same(emulsion, picker.SelectedExplosive)
+                ' One the list lacks is added and picked.
+                Dim heavy As New Explosive("HA", "Heavy ANFO", 1200, 3.2, Nothing)
+                picker.SelectedExplosive = heavy
+                Assert.Same(heavy, picker.SelectedExplosive)
+                Assert.Equal(4, picker.Items.Count)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub EnumerationBoxOfAWindowShowsTheDescriptionsOfItsValues()
+            ' The move-rings window opened from the ring-set tools.
+            Using window As New Aegis.MainWindow.RibbonWindow()
+                Dim form = window.Click(Of Global.Aegis.MoveRings)("moveRingsMenuItem")
+                Dim box = Aegis.MainWindow.RibbonWindow.Inner(Of EnumerationComboBox)(form)
+                Dim descriptions = [Enum].GetValues(GetType(Global.Aegis.MoveRings.MeasureFrom)).Cast(Of [Enum])().Select(Function(v) Global.UUBase.LocalizableDescriptionAttribute.GetEnumDescription(v, 0))
+                Assert.Equal(descriptions, box.Items.Cast(Of Object)().Select(Function(i) box.GetItemText(i)))
+                Assert.Equal(descriptions.First(), box.Text)
+            End Using
         End Sub
 
     End Class

@@ -57,6 +57,8 @@ Namespace IREDES
                          New Hole(3, "H3", New Point3(10, 0, 4), New Point3(10, 0, 20), 0.102, False, Nothing)}
             Dim ring = EastFacingRing(holes)
             ring.SlotHoles.Add(New Hole(4, "S1", New Point3(10, 1, 4), New Point3(10, 1, 19), 0.127, False, Nothing))
+            ' A hole with no toe is left out, and out of the count.
+            ring.Holes.Add(New Hole(5, "H5", New Point3(10, 3, 3), Nothing, 0.089, False, Nothing))
 
             Dim doc = DRPlanFactory.GetDRPLan(DRPlanFactory.DRPPLanVersion.One, ring, False, New Drill("Maker", "Rig 2"), "test plan",
                                               IREDES_Base.CoordinateSystemConvention.RHS, True)

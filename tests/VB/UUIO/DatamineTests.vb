@@ -64,6 +64,32 @@ Namespace UUIO
         End Sub
 
         <Fact>
+        Public Sub StringsWithAttributesAreWrittenOneRecordAVertex()
+            Dim file = TempPrefix() & ".dm"
+            ' The attribute texts are empty: any other goes through a hidden-string helper.
+            Dim attributes = Function() New Dictionary(Of String, String) From {{"HOLE", ""}}
+            Dim strings = {Tuple.Create(New PiecewiseLinearPath3({New Point3(1, 2, 3), New Point3(4, 5, 6), New Point3(7, 8, 9)}), attributes()),
+                           Tuple.Create(New PiecewiseLinearPath3({New Point3(-1, 0, 0.5), New Point3(-2, 0, 0.5)}), attributes())}
+            Dim widths As New Dictionary(Of String, Integer) From {{"HOLE", 6}}
+            Try
+                Call New DatamineStringsWithAttributesWriter(file, strings, widths, widths.Keys.ToList(), 1.0).write()
+                Dim reader As New DatamineFileReader(file)
+                reader.Read()
+                Assert.Equal({"XP", "YP", "ZP", "PTN", "PVALUE", "IGRADE", "ITIME", "ICLASS", "HOLE", "HOLE"}, reader.Fields.Select(Function(f) f.Name.Trim()))
+                ' Each vertex: its coordinates, its number in its string and the string's number.
+                Dim expected = {{1.0, 2, 3, 1, 1}, {4, 5, 6, 2, 1}, {7, 8, 9, 3, 1}, {-1, 0, 0.5, 1, 2}, {-2, 0, 0.5, 2, 2}}
+                Assert.Equal(5, reader.DataRecords.Count)
+                For r = 0 To 4
+                    For c = 0 To 4
+                        Assert.Equal(expected(r, c), Convert.ToDouble(reader.DataRecords(r)(c)))
+                    Next
+                Next
+            Finally
+                IO.File.Delete(file)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub OtherFilesAreRefused()
             Dim file = TempPrefix() & ".dm"
             Try

@@ -260,12 +260,12 @@ Namespace IREDES.Core
             xlTransmittal.Add(xlPlanHeader)
 
             Dim xlPlanHoles = New XElement(IREDES_V2_02_Namespace + "PlanHoles")
+            ' getDrillHoleNode returns Nothing for a hole without a collar or toe: such a hole
+            ' produces no Hole element and is not counted.
+            Dim xlHoles = (From drillHole In holes Let xlHole = getDrillHoleNode(drillHole, round_to_three) Where xlHole IsNot Nothing Select xlHole).ToList()
             ' add THE TOTAL hole count
-            xlPlanHoles.Add(New XElement(IREDES_V2_02_Namespace + "NumberOfHoles", holes.Count))
-
-            ' getDrillHoleNode returns Nothing for a hole without a collar or toe. Add ignores
-            ' Nothing, so such a hole produces no Hole element.
-            xlPlanHoles.Add((From drillHole In holes Select getDrillHoleNode(drillHole, round_to_three)))
+            xlPlanHoles.Add(New XElement(IREDES_V2_02_Namespace + "NumberOfHoles", xlHoles.Count))
+            xlPlanHoles.Add(xlHoles)
 
             ' add the tunnel outlines
             xlPlanHoles.Add(If(IncludeTunnelOutline AndAlso tunnels.Count > 0,

@@ -135,6 +135,8 @@ Namespace UU_IO.Datamine.Writers
             MyBase.New(file_name)
             _scale = scale_factor
             _stringsWithAttributes = strings_with_attributes.GetEnumerator
+            ' One record per vertex of every path.
+            _recordCount = strings_with_attributes.Sum(Function(s) s.Item1.PointCount)
             _attributeLengths = attribute_lengths
             _attributeOrder = attribute_order
         End Sub
