@@ -11,10 +11,10 @@ Imports Tests.Aegis.MainWindow
 Namespace Aegis.ImportExport
 
     ''' <summary>
-    ''' A ring set's holes exported through the program's own exporters as the main window's handlers
-    ''' call them (the IREDES export window run to its OK, the holes exporter given the chosen file
-    ''' name), and read back: the drill plans as XML (the program has no reader of its own for them),
-    ''' the DXF file by the DXF reader the wireframe import uses.
+    ''' A ring set's holes, toes and laser lines exported, and its rings uploaded, from the main window's commands
+    ''' with their windows answered as a user does (the holes exporter given the chosen file name), and read back:
+    ''' the drill plans as XML (the program has no reader of its own for them), the other files by the readers
+    ''' the imports use, the upload from the drilling-data service's replacement.
     ''' </summary>
     Public Class ExportTests
 
@@ -49,6 +49,18 @@ Namespace Aegis.ImportExport
             Return project
         End Function
 
+        ''' <summary>The export run on the ribbon's project to a file of that name, in a folder of its own that goes at the end.</summary>
+        Private Shared Sub ExportingTo(name As String, export As Action(Of RibbonWindow, String))
+            Dim file = TempFile(name)
+            Try
+                Using window As New RibbonWindow()
+                    export(window, file)
+                End Using
+            Finally
+                Directory.Delete(Path.GetDirectoryName(file), True)
+            End Try
+        End Sub
+
         ''' <summary>The main window's private command (its context-menu actions reach it only under hidden command names).</summary>
         Private Shared Sub Run(window As Global.Aegis.Main, command As String, ParamArray arguments As Object())
             GetType(Global.Aegis.Main).GetMethod(command, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(window, arguments)
@@ -65,9 +77,9 @@ Namespace Aegis.ImportExport
 
         <Fact>
         Public Sub RingSetExportedFromTheRibbonToIredesDrillPlansWithItsNavHolesBesideAVoid()
-            Dim folder = Path.GetDirectoryName(TempFile("x"))
-            Try
-                Using window As New RibbonWindow()
+            ExportingTo("x",
+                Sub(window, file)
+                    Dim folder = Path.GetDirectoryName(file)
                     ' The rings' holes are drilled from a pivot below them, as the program drills them.
                     For Each re In window.RingSet.RingEntities
                         re.Ring.PivotPoints.Add(New Point3(2, re.Ring.Holes(0).Collar.y, -1.5))
@@ -99,10 +111,7 @@ Namespace Aegis.ImportExport
                         Assert.Equal(re.Ring.Holes.Count + 4, holes.Count)
                     Next
                     Assert.Equal(window.RingSet.RingEntities.Count, Directory.GetFiles(folder, "*_NAV.dxf").Length)
-                End Using
-            Finally
-                Directory.Delete(folder, True)
-            End Try
+                End Sub)
         End Sub
 
         <Fact>
@@ -131,11 +140,10 @@ Namespace Aegis.ImportExport
 
         <Fact>
         Public Sub LaserLinesExportedToSurpacStringsFromTheirWindowOnANewInstallation()
-            Dim file = TempFile("laser.str")
             ' A new installation has no settings folder beside the program yet.
             If Directory.Exists(Global.Aegis.ProjectConstants.DefaultSettingsFolderPath) Then Directory.Delete(Global.Aegis.ProjectConstants.DefaultSettingsFolderPath, True)
-            Try
-                Using window As New RibbonWindow()
+            ExportingTo("laser.str",
+                Sub(window, file)
                     Dim editable As Boolean
                     ' The laser lines' window: the offsets and the file typed, OK.
                     TestUIThread.Answering(window.Main,
@@ -159,17 +167,13 @@ Namespace Aegis.ImportExport
                         Dim y = window.RingSet.RingEntities(i).Ring.Holes(0).Collar.y + 1.5
                         Assert.True(reader.Strings(i).points.All(Function(p) System.Math.Abs(p.y - y) < 0.001 AndAlso System.Math.Abs(p.z - 2) < 0.001), "ring " & i)
                     Next
-                End Using
-            Finally
-                Directory.Delete(Path.GetDirectoryName(file), True)
-            End Try
+                End Sub)
         End Sub
 
         <Fact>
         Public Sub HoleToesExportedToTheDxfFileChosenInTheSaveDialog()
-            Dim file = TempFile("toes.dxf")
-            Try
-                Using window As New RibbonWindow()
+            ExportingTo("toes.dxf",
+                Sub(window, file)
                     TestUIThread.Answering(window.Main, Sub(dialog) Save(dialog, "DXF", file), Sub() Run(window.Main, "ExportHoleToes", window.RingSet))
                     Dim document As New DXFDocument()
                     document.Read(file)
@@ -181,10 +185,7 @@ Namespace Aegis.ImportExport
                     For i = 0 To toes.Count - 1
                         Assert.True(New Point3(points(i).X, points(i).Y, points(i).Z).EffectivelyEquals(toes(i), 0.000001), "toe " & i)
                     Next
-                End Using
-            Finally
-                Directory.Delete(Path.GetDirectoryName(file), True)
-            End Try
+                End Sub)
         End Sub
 
         <Fact>
