@@ -70,7 +70,7 @@ Namespace Aegis.ImportExport
         Private Shared Sub Save(dialog As Form, fileType As String, file As String)
             Dim boxes = dialog.Controls.OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox)).ToList()
             Dim types = boxes.Single(Function(c) c.Items.Count > 0)
-            types.SelectedIndex = types.Items.Cast(Of Object)().ToList().FindIndex(Function(t) t.ToString().StartsWith(fileType))
+            types.SelectedIndex = types.Items.Cast(Of Object)().ToList().FindIndex(Function(t) t.ToString().Contains(fileType))
             boxes.Single(Function(c) c IsNot types).Text = file
             dialog.Controls.OfType(Of Button)().Single(Function(b) b.Text = "Save").PerformClick()
         End Sub
@@ -174,7 +174,7 @@ Namespace Aegis.ImportExport
         Public Sub HoleToesExportedToTheDxfFileChosenInTheSaveDialog()
             ExportingTo("toes.dxf",
                 Sub(window, file)
-                    TestUIThread.Answering(window.Main, Sub(dialog) Save(dialog, "DXF", file), Sub() Run(window.Main, "ExportHoleToes", window.RingSet))
+                    TestUIThread.Answering(window.Main, Sub(dialog) Save(dialog, "(*.dxf)", file), Sub() Run(window.Main, "ExportHoleToes", window.RingSet))
                     Dim document As New DXFDocument()
                     document.Read(file)
                     ' Written in the project's units.

@@ -23,7 +23,7 @@ namespace calmeZo.IO.Helpers
                 FileExtensionConstants.Mesh_DXFFileExtension
             };
 
-            string filter = string.Format("ToePoint Files ({0})", options.Select(s => (object)s).ToArray());
+            string filter = string.Join("|", options.Select(s => string.Format("ToePoint Files (*{0})|*{0}", s)));
             return FileNameHelpers.CachableExtensionPromptForFileName(string.Format(IOStrings.str_Export0ToFile, dialogTitle), suggestedFileName, options, cachedKey, stringMap, parent, filter, string.Empty, true);
         }
 
@@ -38,7 +38,7 @@ namespace calmeZo.IO.Helpers
                 FileExtensionConstants.DelimitedFileExtension
             };
 
-            string filter = string.Format("Points Files ({0})", options.Select(s => (object)s).ToArray());
+            string filter = string.Join("|", options.Select(s => string.Format("Points Files (*{0})|*{0}", s)));
             return FileNameHelpers.CachableExtensionPromptForFileName(string.Format(IOStrings.str_Export0ToFile, dialogTitle), suggestedFileName, options, cachedKey, stringMap, parent, filter, string.Empty, true);
         }
 
@@ -50,7 +50,7 @@ namespace calmeZo.IO.Helpers
                 FileExtensionConstants.DelimitedFileExtension
             };
 
-            string filter = string.Format("Charge Points Files ({0})", options.Select(s => (object)s).ToArray());
+            string filter = string.Join("|", options.Select(s => string.Format("Charge Points Files (*{0})|*{0}", s)));
             return FileNameHelpers.CachableExtensionPromptForFileName(string.Format(IOStrings.str_Export0ToFile, dialogTitle), suggestedFileName, options, cachedKey, stringMap, parent, filter, string.Empty, true);
         }
 
