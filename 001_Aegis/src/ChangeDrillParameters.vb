@@ -80,6 +80,12 @@ Public Class ChangeDrillParameters
 		applyNeeded = True
 	End Sub
 
+	Private Sub IndeterminateDrillingParametersControl1_ParametersChanged(sender As Object, e As EventArgs) _
+	Handles IndeterminateDrillingParametersControl1.ParametersChanged
+		ApplyButton.Enabled = ringSelectionControl.Rings.Count > 0
+		applyNeeded = True
+	End Sub
+
 	Private Sub ringSelectionControl_RingsChanged(ByVal sender As Object, _
 	ByVal e As System.Collections.Specialized.NotifyCollectionChangedEventArgs)
 		IndeterminateDrillingParametersControl1. _
@@ -319,6 +325,8 @@ Public Class ChangeDrillParameters
 		' Mesh dependencies are reset once, through the first ring's ring set, before any ring is
 		' re-drilled.
 		ringSelectionControl.Rings(0).RingSet.ResetMeshDependancies()
+		' Each re-drilled ring is made active in turn; the checked rings stay as they are meanwhile.
+		ignoreSelectedRingChange = True
 		For Each currentRing As RingEntity In ringSelectionControl.Rings
 			' Current theme settings are copied into each ring before re-drilling, so the new
 			' holes follow them.
@@ -348,6 +356,7 @@ Public Class ChangeDrillParameters
 			' including FormClosing.
 			Application.DoEvents()
 		Next
+		ignoreSelectedRingChange = False
 		ringSelectionControl.ClearMarkings()
 		ringSelectionControl.MarkRingsAsEdited(Function(r As RingEntity) r.EditState <> 0 And _
 		r.EditState <> RingEntity.EditStates.SlotPlacement)

@@ -25,6 +25,8 @@ Public Class CustomSlotPatternHole
         _loaded = hole.Loaded
         _radii = If(hole.Radii Is Nothing, New List(Of Double), New List(Of Double)(hole.Radii))
         _sequence = hole.Sequence
+        _propertyList = New List(Of PropertySettings)
+        buildPropertySettingsList()
     End Sub
 
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged

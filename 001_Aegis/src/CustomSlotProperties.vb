@@ -109,9 +109,14 @@ Public Class CustomSlotProperties
     ' *****************************************************************
     Private m_SlotPattern As SlotPattern
 
-    ''' <summary>The property-grid view of the slot pattern given.</summary>
+    ''' <summary>The property-grid view of the slot pattern given: its figures, to four decimals, in square metres or feet.</summary>
     Public Sub New(pattern As SlotPattern)
         m_SlotPattern = pattern
+        m_Slot = New SlotProperties(pattern)
+        m_Rounder = Rounding.GetRoundingToNearestNthValue(0.0001)
+        m_AreaConverter = New AreaConverter()
+        _propertyList = New List(Of PropertySettings)
+        buildPropertySettingsList()
     End Sub
     Private m_Slot As SlotProperties
     Private m_Rounder As Rounding

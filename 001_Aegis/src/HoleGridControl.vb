@@ -151,7 +151,7 @@ Public Class HoleGridControl
         SuperGridControl1.HScrollBar.Height = 17
 
         CommentsColumn = New GridColumn(My.Resources.UI_Strings.str_Comments) With {
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_COMMENTS,
             .EditorType = GetType(GridTextBoxXEditControl),
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill,
             .MinimumWidth = 50}
@@ -159,7 +159,7 @@ Public Class HoleGridControl
         ' These display settings are only starting values. UpdateVisibleColumns replaces them from
         ' the settings.
         AngleFromHorizontalColumn = New GridColumnDoubleWithUnits(My.Resources.UI_Strings.str_Angle_From_Horizontal) With {
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_ANGLE_FROM_HORIZONTAL,
             .DisplayedDigits = Me.HoleGridViewModel.Settings.ApperentRotationColumnSettings.Digits,
             .DisplayTrailingZeros = Me.HoleGridViewModel.Settings.AzimuthColumnSettings.DisplayTrailingZeros,
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill,
@@ -168,7 +168,7 @@ Public Class HoleGridControl
             .DefaultMetricUnit = 0}
 
         ExplosiveWeightColumn = New GridColumnDoubleWithUnits(calmeZo.GlobalResources.Localizable.Common.str_Explosive_Weight_Compact) With {
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_EXPLOSIVE_WEIGHT,
             .DisplayedDigits = Me.HoleGridViewModel.Settings.ExplosiveWeightColumnSettings.Digits,
             .DisplayTrailingZeros = Me.HoleGridViewModel.Settings.ExplosiveWeightColumnSettings.DisplayTrailingZeros,
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill,
@@ -177,7 +177,7 @@ Public Class HoleGridControl
             .DefaultMetricUnit = 0}
 
         AzimuthColumn = New GridColumnDoubleWithUnits(My.Resources.UI_Strings.str_Azimuth) With {
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_AZIMUTH,
             .DisplayedDigits = Me.HoleGridViewModel.Settings.AzimuthColumnSettings.Digits,
             .DisplayTrailingZeros = Me.HoleGridViewModel.Settings.AzimuthColumnSettings.DisplayTrailingZeros,
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill,
@@ -186,33 +186,33 @@ Public Class HoleGridControl
             .DefaultMetricUnit = 0}
 
         RotationColumn = New GridColumnAngle(My.Resources.UI_Strings.str_Rotation) With {
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_ROTATION,
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill}
 
         ' The format argument is a line break, so the header text shows on two lines. The header
         ' row height is set to 30 further down.
         ApparentRotationColumn = New GridColumnAngle(String.Format(My.Resources.UI_Strings.str_Apparent_Rotation1, Environment.NewLine)) With {
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_APPARENT_ROTATION,
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill}
 
         ' The flag marks this as the dump angle. UpdateColumnConventions gives it the drill's dump
         ' convention, not the rotation convention.
         TiltColumn = New GridColumnAngle(My.Resources.UI_Strings.str_Tilt) With {
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_TILT,
             .isDumpAngle = True,
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill}
 
         ' The drop-down values come from BaseValues, which UpdateColumnConventions fills with the
         ' drill's diameters in metres.
         DiameterColumn = New GridColumnDoubleWithUnitsCombo(My.Resources.UI_Strings.str_Diameter1) With {
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_DIAMETER,
             .UnitConverter = New LengthConverter(1),
             .DefaultImperialUnit = 2,
             .DefaultMetricUnit = 0,
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill}
 
         IdColumn = New GridColumn(My.Resources.UI_Strings.str_Id) With {
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_NAME,
             .EditorType = GetType(GridTextBoxXEditControl),
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill}
 
@@ -221,13 +221,13 @@ Public Class HoleGridControl
             .DisplayTrailingZeros = True,
             .DefaultImperialUnit = 3,
             .DefaultMetricUnit = 1,
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_LENGTH,
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill}
 
         ' Rod count has no unit converter, so unit settings never apply to it.
         RodCountColumn = New CalteNor.GridColumnDoubleText(calmeZo.GlobalResources.Localizable.Common.str_Rod_Count_Compact) With {
             .DisplayTrailingZeros = True,
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PiRodCount,
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill}
 
         HorizontalPivotOffset = New GridColumnDoubleWithUnits(String.Format(My.Resources.UI_Strings.str_Horizontal_Pivot_Offset1, Environment.NewLine)) With {
@@ -235,7 +235,7 @@ Public Class HoleGridControl
             .DisplayTrailingZeros = True,
             .DefaultImperialUnit = 3,
             .DefaultMetricUnit = 1,
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_HORIZONAL_PIVOT_OFFSET,
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill}
 
         CollarOffsetColumnX = New GridColumnDoubleWithUnits(String.Format(My.Resources.UI_Strings.str_Collar_Offset1, Environment.NewLine)) With {
@@ -243,7 +243,7 @@ Public Class HoleGridControl
             .DisplayTrailingZeros = True,
             .DefaultImperialUnit = 3,
             .DefaultMetricUnit = 1,
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_COLLAR_OFFSET,
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill}
 
         ToeOffsetColumnX = New GridColumnDoubleWithUnits(String.Format(My.Resources.UI_Strings.str_Toe_Offset1, Environment.NewLine)) With {
@@ -251,7 +251,7 @@ Public Class HoleGridControl
             .DisplayTrailingZeros = True,
             .DefaultImperialUnit = 3,
             .DefaultMetricUnit = 1,
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_TOE_OFFSET,
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill}
 
         ColumnCollarSpacingPrevious = New GridColumnDoubleWithUnits(My.Resources.UI_Strings.str_Previous) With {
@@ -259,7 +259,7 @@ Public Class HoleGridControl
             .DisplayTrailingZeros = True,
             .DefaultImperialUnit = 3,
             .DefaultMetricUnit = 1,
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_COLLAR_SPACING_PREVIOUS,
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill}
 
         ColumnCollarSpacing = New GridColumnDoubleWithUnits(My.Resources.UI_Strings.str_Next) With {
@@ -267,7 +267,7 @@ Public Class HoleGridControl
             .DisplayTrailingZeros = True,
             .DefaultImperialUnit = 3,
             .DefaultMetricUnit = 1,
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_COLLAR_SPACING_NEXT,
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill}
 
         ColumnToeSpacingPrevious = New GridColumnDoubleWithUnits(My.Resources.UI_Strings.str_Previous) With {
@@ -275,7 +275,7 @@ Public Class HoleGridControl
             .DisplayTrailingZeros = True,
             .DefaultImperialUnit = 3,
             .DefaultMetricUnit = 1,
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_TOE_SPACING_PREVIOUS,
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill}
 
         ColumnToeSpacing = New GridColumnDoubleWithUnits(My.Resources.UI_Strings.str_Next) With {
@@ -283,17 +283,17 @@ Public Class HoleGridControl
             .DisplayTrailingZeros = True,
             .DefaultImperialUnit = 3,
             .DefaultMetricUnit = 1,
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_TOE_SPACING_NEXT,
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill}
 
         ' Breakthrough values are edited through BreakthroughEditControl, not a plain text box.
         BreakthroughColumn = New GridColumn(My.Resources.UI_Strings.str_Breakthrough) With {
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_BREAKTHROUGH,
             .EditorType = GetType(BreakthroughEditControl),
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill}
 
         StatusColumn = New GridColumn(My.Resources.UI_Strings.str_Status) With {
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_STATUS,
             .[ReadOnly] = True,
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill}
 
@@ -305,19 +305,19 @@ Public Class HoleGridControl
                 Me.HoleGridViewModel.GetOrderColumnSortDirection() = DevComponents.DotNetBar.SuperGrid.SortDirection.Ascending,
                 DevComponents.DotNetBar.SuperGrid.SortDirection.Ascending,
                 DevComponents.DotNetBar.SuperGrid.SortDirection.Descending),
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_ORDERED_INDEX,
             .[ReadOnly] = True,
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill}
 
         PrimingPointCountColumn = New GridColumn(calmeZo.GlobalResources.Localizable.Common.str_Priming_Point_Count_Compact) With {
             .SortIndicator = DevComponents.DotNetBar.SuperGrid.SortIndicator.None,
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_PRIMER_COUNT,
             .[ReadOnly] = True,
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill}
 
         ChargeCountColumn = New GridColumn(calmeZo.GlobalResources.Localizable.Common.str_Charge_Count_Compact) With {
             .SortIndicator = DevComponents.DotNetBar.SuperGrid.SortIndicator.None,
-            .DataPropertyName = "",
+            .DataPropertyName = HoleGridAbstractRow.PI_CHARGE_COUNT,
             .[ReadOnly] = True,
             .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill}
 

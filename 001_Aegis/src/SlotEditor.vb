@@ -119,6 +119,14 @@ Partial Public Class SlotEditor
 
 #End Region
 
+    ''' <summary>No hole size picked and no outline begun yet; a hole's tooltip shows once the pointer rests on it.</summary>
+    Public Sub New()
+        _addedRadii = Double.NaN
+        _addedPoints = New List(Of PointF)
+        _ttHoverTimer = New Timer() With {.Interval = 500}
+        AddHandler _ttHoverTimer.Tick, Sub(sender, e) _showToolTip()
+    End Sub
+
 #Region "Events"
     Public Event SelectionChanged(sender As Object, e As EventArgs)
 

@@ -75,9 +75,13 @@ Public Class SlotPatternEditor3
         AdvPropertyGridHoles.SelectedObject = _props
         AdvPropertyGridHoles.HelpType = DevComponents.DotNetBar.ePropertyGridHelpType.Disabled
         InitializeSlotProperties()
+        ' The common hole radii (m) offered while none are remembered: 51 to 152 mm, and 2 to 6 inch holes.
+        _CRstringMetric = "0.0255,0.032,0.038,0.0445,0.051,0.0635,0.076"
+        _CRstringImperial = "0.0254,0.03175,0.0381,0.04445,0.0508,0.0635,0.0762"
+        LoadShowOptions()
         AddItemsToSnapButton()
         AddItemsToAddHoleButton()
-        LoadShowOptions()
+        SlotEditor1.BuildContextMenu(ContextMenuBar1)
         SlotEditor1.Slot = _slotPattern
     End Sub
 

@@ -11,6 +11,14 @@ Public Class SlotProperties
   Implements INotifyPropertyChanged
 
   Private _Slot As SlotPattern
+
+	''' <summary>The figures of the slot pattern given, worked out again whenever it changes.</summary>
+	Public Sub New(slot As SlotPattern)
+		_Slot = slot
+		If slot IsNot Nothing Then AddHandler slot.Changed, AddressOf AegisModifiedEventHandler
+		Calculate(slot)
+	End Sub
+
 	''' <summary>
 	''' Recomputes every figure from the held slot whenever this handler is invoked.
 	''' </summary>

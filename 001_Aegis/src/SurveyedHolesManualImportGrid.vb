@@ -144,6 +144,12 @@ Public Class SurveyedHolesManualImportGrid
 
 #Region "Methods"
 
+    ''' <summary>The grid's look, handlers, context menu and columns are set up once, when the control is made.</summary>
+    Public Sub New()
+        InitializeComponent()
+        InitializeGrid()
+    End Sub
+
     ''' <summary>
     ''' Sets grid appearance and input handlers, attaches the cell context menu, then builds the
     ''' columns.
@@ -191,6 +197,11 @@ Public Class SurveyedHolesManualImportGrid
         With AwesomeSupergrid1.PrimaryGrid.DefaultVisualStyles.CellStyles.Default
             .Alignment = Style.Alignment.MiddleCenter
         End With
+        ' Planned (read-only) cells and cells with no deviation keep the grids' read-only and standard colours, by row parity.
+        _AlternateRowEvenBoundBack1 = New Style.Background(CalteNor.StromaGrid.GetRowReadOnlyColor(0))
+        _AlternateRowOddBoundBack1 = New Style.Background(CalteNor.StromaGrid.GetRowReadOnlyColor(1))
+        _AlternateRowEvenDefaultBack1 = New Style.Background(CalteNor.StromaGrid.GetRowStandardAlternatingColor(0))
+        _AlternateRowOddDefaultBack1 = New Style.Background(CalteNor.StromaGrid.GetRowStandardAlternatingColor(1))
         ' SelectionChanged is added here and then removed and re-added by SetSelectedHoleRow; the
         ' method passed must stay the same so RemoveHandler matches it.
         AddHandler AwesomeSupergrid1.SelectionChanged, AddressOf Me.HandleRowSelected

@@ -31,7 +31,7 @@ Namespace Common.Names
         Private _increment As Integer = 1
         Private _useReverseOrder As Boolean
         Private _showLeadingZeroes As Boolean
-        Private _digitsToPadTo As Integer
+        Private _digitsToPadTo As Integer = 2
         Private _ringNameOriginPosition As RingNamingOriginPosition
         Private _count As Integer
         ' How many names were given since the last reset, and the index of the first of them.
