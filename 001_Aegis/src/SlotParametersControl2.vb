@@ -15,6 +15,30 @@ Public Class SlotParametersControl2
 
     Private _recursiveDataBindingController As RecursiveDataBindingController
 
+    ''' <summary>
+    ''' Each box and check box edits the slot parameter of its name, and the explosive picked edits theirs; the
+    ''' explosive list is filled once the control has loaded.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+        _recursiveDataBindingController = New RecursiveDataBindingController(GetType(SlotParameters), Nothing)
+        With _recursiveDataBindingController
+            .add(minChargeLengthUnitNumericDisplayTextbox, NameOf(SlotParameters.MinChargeLength))
+            .add(minCollarLengthUnitNumericDisplayTextbox, NameOf(SlotParameters.MinCollarLength))
+            .add(maxChargeLengthUnitNumericDisplayTextbox, NameOf(SlotParameters.MaxChargeLength))
+            .add(inertDeckLengthUnitNumericDisplayTextbox, NameOf(SlotParameters.InertDeckLength))
+            .add(plugDistanceUnitNumericDisplayTextbox, NameOf(SlotParameters.PlugDistance))
+            .add(OreContactOffsetUnitNumericDisplayTextbox, NameOf(SlotParameters.OreContactOffset))
+            .add(maxLengthUnitNumericDisplayTextbox, NameOf(SlotParameters.MaxLength))
+            .add(maxLengthCheckBox, NameOf(SlotParameters.UseMaxLength))
+            .add(addIntertDecksCheckBox, NameOf(SlotParameters.AddInertDecks))
+            .add(ignoreContactsCheckBox, NameOf(SlotParameters.IgnoreContacts))
+            .add(extendToBreakthroughCheckBox, NameOf(SlotParameters.ExtendToBreakthrough))
+            .add(Me, NameOf(Explosive), NameOf(SlotParameters.Explosive))
+        End With
+        AddHandler Load, AddressOf UI_ComboboxesFinishedLoading
+    End Sub
+
 #Region "DisplayBaseUnits"
     Public Const DISPLAY_BASE_UNITS_PROPERTY_IDENTIFIER As String = "DisplayBaseUnits"
     Private _displayBaseUnits As Boolean

@@ -15,25 +15,10 @@ Namespace Aegis.MainWindow
             Return DirectCast(MainWindowTests.Find(controls.OfType(Of ItemHostControl)().SelectMany(Function(b) b.Items.Cast(Of BaseItem)()), name), ButtonItem)
         End Function
 
-        ''' <summary>Clicks a ribbon command that opens a modal window, and does with the window what the user does there.</summary>
-        Private Shared Sub InDialog(Of TForm As Form)(window As RibbonWindow, name As String, use As Action(Of TForm))
-            Dim seen = False
-            Using timer As New Timer() With {.Interval = 100}
-                AddHandler timer.Tick, Sub()
-                                           Dim dialog = Application.OpenForms.OfType(Of TForm)().FirstOrDefault()
-                                           If dialog Is Nothing OrElse seen Then Return
-                                           seen = True
-                                           use(dialog)
-                                       End Sub
-                timer.Start()
-                window.Item(Of ButtonItem)(name).RaiseClick()
-            End Using
-            Assert.True(seen)
-        End Sub
-
         <Fact>
         Public Sub DrillParametersApplyReDrillsEverySelectedRing()
             Using window As New RibbonWindow()
+                ' A ring set made in the ring set window carries its layout parameters (the helper's set is made in code).
                 window.RingSet.StopeLayoutParameters = New Global.UUBase.RingGeneration.StopeLayoutParameters()
                 Dim form = window.Click(Of Global.Aegis.ChangeDrillParameters)("drillParameters2Button")
                 Dim before = window.RingSet.RingEntities.Select(Function(r) r.Ring).ToList()
@@ -44,11 +29,9 @@ Namespace Aegis.MainWindow
                 form.ValidateChildren()
                 DirectCast(form.Controls.Find("ApplyButton", True).Single(), Button).PerformClick()
                 Application.DoEvents()
-                Dim rsc = form.Controls.Find("ringSelectionControl", True).Single()
-                Console.WriteLine("DBG rings " & DirectCast(rsc, Global.Aegis.MultiRingSelectionControl).Rings.Count & " enabled " & form.Controls.Find("ApplyButton", True).Single().Enabled)
-                For Each r In window.RingSet.RingEntities
-                    Console.WriteLine("DBG " & r.Id & " holes " & r.Ring.Holes.Count & " err " & If(r.ErrorData Is Nothing, "", r.ErrorData.ToString()))
-                Next
+                ' Both rings are re-drilled at the new spacing, and both stay checked for the next Apply.
+                Assert.Equal(2, RibbonWindow.Inner(Of Global.Aegis.MultiRingSelectionControl)(form).Rings.Count)
+                Assert.All(window.RingSet.RingEntities, Sub(r) Assert.Equal(1.5, r.DrillingParameters.Spacing))
                 Assert.All(window.RingSet.RingEntities, Sub(r) Assert.DoesNotContain(r.Ring, before))
             End Using
         End Sub
@@ -103,8 +86,9 @@ Namespace Aegis.MainWindow
         <Fact>
         Public Sub NewSlotPatternTakesAHoleClickedInAndIsSavedToTheGallery()
             Using window As New RibbonWindow()
-                Dim gallery = window.Item(Of ButtonItem)("slotPatternButton")
-                gallery.SubItems.OfType(Of ButtonItem)().Single(Function(b) TypeOf b.Tag Is Tuple(Of Global.UUBase.Common.Core.SlotPattern, Object) AndAlso DirectCast(b.Tag, Tuple(Of Global.UUBase.Common.Core.SlotPattern, Object)).Item1 Is Nothing).RaiseClick()
+                ' As the slot gallery's "New" entry does (Main.14.vb; the gallery is one for the program, so the windows
+                ' of earlier tests still listen to it).
+                window.Main.ShowChildForm(New Global.Aegis.SlotPatternEditor3(window.Settings, Nothing))
                 Application.DoEvents()
                 Dim editor = Application.OpenForms.OfType(Of Global.Aegis.SlotPatternEditor3)().Single()
                 Dim figures = DirectCast(RibbonWindow.Inner(Of Global.Aegis.StromaPropertyGrid)(editor).SelectedObject, Global.Aegis.CustomSlotProperties)
@@ -121,6 +105,24 @@ Namespace Aegis.MainWindow
                 BarItem(editor, "btn_save").RaiseClick()
                 Dim name = drawing.Slot.Id
                 Assert.Single(Global.Aegis.ProjectHelperFunctions.LoadAllSlotPatternsWithPreviews(), Function(p) p.Id = name AndAlso p.HoleCount = 1)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub SlotParametersTakeATypedPlugDistanceOnApply()
+            Using window As New RibbonWindow()
+                Dim ring = window.RingSet.SelectedRing
+                Dim radius = window.Rig.AvailableHoleDiameters(0).HoleDiameter / 2000
+                Dim square As New Global.UUBase.Common.Math.Geometry.PathF({New PointF(-1, -1), New PointF(1, -1), New PointF(1, 1), New PointF(-1, 1)})
+                window.Settings.Actions.AddSlotToRing(window.Main, ring, New Global.UUBase.Common.Core.SlotPattern("S", {New Global.UUBase.Common.Core.SlotPatternHole("1", 0, 0, radius, False, 0)}, square))
+                Application.DoEvents()
+                Dim form = window.Click(Of Global.Aegis.ChangeSlotParameters)("slotParameters2Button")
+                Dim plug = DirectCast(form.Controls.Find("plugDistanceUnitNumericDisplayTextbox", True).Single(), Global.CalteNor.Common.BindingComponents.UnitNumericDisplayTextbox)
+                plug.Value = 0.5
+                plug.Focus()
+                form.ValidateChildren()
+                DirectCast(form.Controls.Find("ApplyButton", True).Single(), Button).PerformClick()
+                Assert.Equal(0.5, ring.SlotParameters.PlugDistance, 6)
             End Using
         End Sub
 
