@@ -36,7 +36,7 @@ Public Class BuildLines
         update_scenarios()
         Dim activeIndex = _global.ActiveProject.Scenarios.ToList().IndexOf(_global.ActiveProject.ActiveScenario)
         If activeIndex >= 0 Then ScenariosTree.UpdateTree(_scenarios(activeIndex))
-        SetBindings()
+        ShowProjectMeshes()
         create_polyline_grid_columns()
         create_polyline_grid_rows(_constructed_lines)
         UpdateUI()
@@ -74,8 +74,9 @@ Public Class BuildLines
 
     ''' <summary>
     ''' This binds the view's section, origin, bounds and ring-set properties to the shared General
-    ''' bindings, so the view follows the same settings as the rest of the program. It also loads
-    ''' the project meshes of the four types into the view.
+    ''' bindings, so the view follows the same settings as the rest of the program. Nothing calls
+    ''' it: no class of the program holds those General settings, and the view has none of the
+    ''' properties named.
     ''' </summary>
     Private Sub SetBindings()
 
@@ -139,7 +140,10 @@ Public Class BuildLines
 
         _globalBindings.BindingProperty("General").BindingProperty("DrillRingSet").Add(HoleLayoutControl1,
             "RingSet", "RingSet")
+    End Sub
 
+    ''' <summary>Loads copies of the project meshes of the four types into the view.</summary>
+    Private Sub ShowProjectMeshes()
         _active_project_ad_mesh_clones_void =
             _global.ActiveProject.GetAllMeshesOfType(AegisMesh.MeshType.Void) _
                 .Select(Function(am) New AegisMesh(am)) _

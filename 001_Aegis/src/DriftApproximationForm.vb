@@ -59,6 +59,9 @@ Public Class DriftApproximationForm
         aroundObjectRadioButton.Checked = Not mEntireMine
         AddHandler okButton.EnabledChanged, AddressOf okButton_EnabledChanged
         AddHandler FormClosing, AddressOf DriftApproximationForm_FormClosing
+        ' OK waits for an approximation; turning it off ends the set-up, and a change of the
+        ' parameters from now on computes one.
+        okButton.Enabled = False
     End Sub
 
     ' Private members for Drift Approximation

@@ -111,9 +111,9 @@ Public Class ExportMeshes
         'and export according to the extension
         If _folderPathName.EndsWith(ProjectConstants.Mesh_DatamineFileExtension) Then
 
-            ' The Datamine writer is given a ".00t" file with the chosen base name in the chosen
-            ' folder, not the chosen path itself.
-            Dim mesh_filename As String = IO.Path.Combine(IO.Path.GetDirectoryName(_folderPathName), String.Format("{0}.00t", IO.Path.GetFileNameWithoutExtension(_folderPathName)))
+            ' The Datamine writer is given the chosen path without its extension: it writes the
+            ' pair of files that name takes, "...pt.dm" and "...tr.dm".
+            Dim mesh_filename As String = IO.Path.Combine(IO.Path.GetDirectoryName(_folderPathName), IO.Path.GetFileNameWithoutExtension(_folderPathName))
             'write the mesh to a wireframe
             Dim mesh_writer As New DatamineMeshWriter(mesh_filename, meshes, (If(MetricRadioButton.Checked, 1.0, UUBase.Common.Math.Units.Length.Convert(1.0, UUBase.Common.Math.Units.Length.Unit.m, UUBase.Common.Math.Units.Length.Unit.ft))))
             ' The scale passed is 1.0 for metric, otherwise the feet length of 1 metre, so the

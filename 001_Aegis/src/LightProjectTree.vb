@@ -219,7 +219,7 @@ Partial Public Class LightProjectTree
 	''' <summary>
 	''' Remembers the selected node and triggers the <see cref="AfterProjectNodeSelected"/> event.
 	''' </summary>
-	Private Sub TreeProject_AfterNodeSelect(ByVal sender As Object, ByVal e As DevComponents.AdvTree.AdvTreeNodeEventArgs)
+	Private Sub TreeProject_AfterNodeSelect(ByVal sender As Object, ByVal e As DevComponents.AdvTree.AdvTreeNodeEventArgs) Handles Me.AfterNodeSelect
 		m_LastEnteredNode = e.Node
 		' The sender is the selected node rather than the tree, so handlers read the node from
 		' sender because the args carry no data.

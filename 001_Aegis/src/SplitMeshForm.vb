@@ -15,14 +15,19 @@ Public Class SplitMeshForm
 
     Private WithEvents _controller As SplitMeshExportController
 
-    ''' <summary>The form splitting a mesh of the project into its separate pieces, for the scenario given.</summary>
+    ''' <summary>The form splitting a mesh of the project at the planes of the scenario's rings that are ticked.</summary>
     Public Sub New(globalSettings As GlobalSettings, scenario As Scenario)
         MyBase.New(globalSettings)
         InitializeComponent()
+        Dim meshes As New AegisMeshList(globalSettings.ActiveProject.CADMeshes.OfType(Of AegisMesh)())
         _controller = New SplitMeshExportController() With {
             .CloneScenario = scenario,
-            .SplitMeshController = New SplitMeshController()
+            .SplitMeshController = New SplitMeshController(),
+            .SelectRingsController = New BMESelectRingsController() With {.Scenario = scenario}
         }
+        ' The rings ticked give the split its planes; the mesh picked in the tree is split at them.
+        SelectBMERingsControl.Controller = _controller.SelectRingsController
+        WireframeComboTree1.Meshes = meshes
         DataBindingFirstControls()
     End Sub
 

@@ -1,11 +1,14 @@
-// Stand-in for the DevComponents library, written from its callers: docking. A manager keeps the bars of a form;
+// Stand-in for the DevComponents library, written from its callers: docking. A manager keeps the bars of a form
+// and gives their layout as XML, or lays them out again by one;
 // a dock site is a docked panel that shows the bars docked to it; a bar laid out as a dock container shows its
 // dock container items as tabs over the selected item's control.
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
 using System.Drawing;
+using System.Linq;
 using System.Windows.Forms;
+using System.Xml.Linq;
 
 namespace DevComponents.DotNetBar
 {
@@ -153,7 +156,64 @@ namespace DevComponents.DotNetBar
         public ColorScheme ColorScheme { get; } = new ColorScheme();
         public eDotNetBarStyle Style { get; set; }
         public string LicenseKey { get; set; }
-        public string LayoutDefinition { get; set; }
+
+        /// <summary>The dock layout as XML: each bar on a dock site (in the site's order) or floating, with its side,
+        /// docking, size, dock container items and selected item. A layout set docks the bars it names so again,
+        /// moving the items it lists into them; the other bars leave their sites.</summary>
+        public string LayoutDefinition
+        {
+            get
+            {
+                var root = new XElement("dotnetbarlayout");
+                foreach (var bar in LaidOutBars())
+                    root.Add(new XElement("Bar", new XAttribute("type", "DockSite"), new XAttribute("name", bar.Name ?? ""),
+                        new XAttribute("dockside", bar.Docked ? SideOf(bar.DockedSite) : eDockSide.None), new XAttribute("dock", bar.Dock),
+                        new XAttribute("width", bar.Width), new XAttribute("height", bar.Height),
+                        new XAttribute("selected", bar.SelectedDockContainerItem?.Name ?? ""),
+                        new XElement("Items", bar.Items.OfType<DockContainerItem>().Select(i => new XElement("DockContainerItem", new XAttribute("name", i.Name ?? ""))))));
+                return root.ToString();
+            }
+            set
+            {
+                if (string.IsNullOrEmpty(value)) return;
+                var layout = XElement.Parse(value);
+                var bars = Bars.Concat(Sites().SelectMany(s => s.Controls.OfType<Bar>())).Distinct().ToList();
+                var items = bars.SelectMany(b => b.Items.OfType<DockContainerItem>()).Concat(Items.OfType<DockContainerItem>()).Distinct().ToList();
+                foreach (var site in Sites())
+                    foreach (var b in site.Controls.OfType<Bar>().ToList()) { site.Controls.Remove(b); b.DockedSite = null; }
+                foreach (var e in layout.Elements("Bar"))
+                {
+                    var listed = e.Element("Items").Elements().Select(i => items.FirstOrDefault(d => d.Name == (string)i.Attribute("name"))).Where(d => d != null).ToList();
+                    var bar = bars.FirstOrDefault(b => b.Name == (string)e.Attribute("name")) ?? bars.FirstOrDefault(b => listed.Any(b.Items.Contains));
+                    if (bar == null) continue;
+                    foreach (var item in listed)
+                    {
+                        bars.FirstOrDefault(b => b != bar && b.Items.Contains(item))?.Items.Remove(item);
+                        if (!bar.Items.Contains(item)) bar.Items.Add(item);
+                        item.Visible = true;
+                    }
+                    bar.SelectedDockContainerItem = listed.FirstOrDefault(d => d.Name == (string)e.Attribute("selected")) ?? bar.SelectedDockContainerItem;
+                    bar.Width = (int)e.Attribute("width");
+                    bar.Height = (int)e.Attribute("height");
+                    var side = (eDockSide)Enum.Parse(typeof(eDockSide), (string)e.Attribute("dockside"));
+                    var site = Sites().FirstOrDefault(s => SideOf(s) == side);
+                    if (site == null) { Dock(bar, eDockSide.None); continue; }
+                    bar.Dock = (DockStyle)Enum.Parse(typeof(DockStyle), (string)e.Attribute("dock"));
+                    site.Controls.Add(bar);
+                    bar.DockedSite = site;
+                    bar.DockSide = side;
+                }
+            }
+        }
+
+        private IEnumerable<DockSite> Sites() => new[] { LeftDockSite, RightDockSite, TopDockSite, BottomDockSite, FillDockSite }.Where(s => s != null);
+
+        private eDockSide SideOf(DockSite site) => site == LeftDockSite ? eDockSide.Left : site == RightDockSite ? eDockSide.Right
+            : site == TopDockSite ? eDockSide.Top : site == BottomDockSite ? eDockSide.Bottom : site == FillDockSite ? eDockSide.Document : eDockSide.None;
+
+        /// <summary>The bars on the dock sites, then the floating ones (on a form of their own).</summary>
+        private IEnumerable<Bar> LaidOutBars() =>
+            Sites().SelectMany(s => s.Controls.OfType<Bar>()).Concat(Bars.Where(b => !b.Docked && b.Parent is Form));
         public DockContainerItem ActiveDockContainerItem { get; private set; }
 
         public event ActiveDockContainerChangedEventHandler ActiveDockContainerChanged;

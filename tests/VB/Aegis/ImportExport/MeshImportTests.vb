@@ -1,6 +1,5 @@
 Imports System.IO
 Imports UU_IO.DXF
-Imports UU_IO.Datamine.Writers
 Imports UUBase.Common.Math.Geometry
 Imports UUBase.Common.Math.Units
 
@@ -27,12 +26,9 @@ Namespace Aegis.ImportExport
         End Sub
 
         Private Shared Sub Run(importer As Global.Aegis.WireframeFileImporter)
+            TestUIThread.Enter()
             importer.RunWorkerAsync()
-            Dim waited = Stopwatch.StartNew()
-            While importer.IsBusy AndAlso waited.Elapsed.TotalSeconds < 30
-                Threading.Thread.Sleep(20)
-            End While
-            Assert.False(importer.IsBusy)
+            Assert.True(TestUIThread.WaitFor(Function() Not importer.IsBusy))
         End Sub
 
         <Fact>
@@ -56,24 +52,28 @@ Namespace Aegis.ImportExport
         End Sub
 
         <Fact>
-        Public Sub DatamineWireframePairIsImported()
-            Dim prefix = TempFile("pit")
+        Public Sub WireframesExportedAsDatamineAreImportedAgainAsOnePair()
+            Dim settings As New Global.Aegis.GlobalSettings()
+            settings.ActiveProject = settings.CreateDefaultProject()
             Dim triangles As New List(Of TrianglePointIndexSet) From {
                 New TrianglePointIndexSet(0, 2, 1), New TrianglePointIndexSet(0, 1, 3), New TrianglePointIndexSet(1, 2, 3), New TrianglePointIndexSet(0, 3, 2)}
-            Dim writer As New DatamineMeshWriter(prefix, {New Mesh(Tetrahedron, triangles)}, 1.0)
-            writer.write()
-            ' A Datamine wireframe is a points file and a triangles file named alike.
-            Dim pointFile = prefix & Global.Aegis.ProjectConstants.Mesh_DatamineFileSuffix
-            Dim triangleFile = prefix & Global.Aegis.ProjectConstants.Mesh_DatamineTriangleFileSuffix
-            File.Move(writer.PointFileName, pointFile)
-            File.Move(writer.TriangleFileName, triangleFile)
-            Dim importer As New Global.Aegis.DatamineMeshFileImporter(triangleFile, pointFile, Length.Unit.Meters)
-            Run(importer)
-            Dim mesh = importer.Meshes.Single()
-            Assert.Equal(4, mesh.triangleIndices.Count)
-            For Each p In Tetrahedron
-                Assert.Contains(mesh.points, Function(q) q.EffectivelyEquals(p, 0.000001))
-            Next
+            Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+            Using export As New Global.Aegis.ExportMeshes(settings, Nothing, {New Global.Aegis.AegisMesh(New Mesh(Tetrahedron, triangles), Color.Gray, "Pit")})
+                ' The file as the save dialog leaves it, then OK: written in the project's unit (feet), as it is read back.
+                export.GetType().GetField("_folderPathName", flags).SetValue(export, TempFile("pit" & Global.Aegis.ProjectConstants.Mesh_DatamineFileExtension))
+                export.GetType().GetMethod("OkButton_Click", flags).Invoke(export, {export, EventArgs.Empty})
+            End Using
+            ' The import window, given the folder's files, lists the points and triangles files as one wireframe.
+            Using import As New Global.Aegis.ImportWireframes(settings, Nothing, Directory.GetFiles(_folder).ToList())
+                Dim listed = DirectCast(import.GetType().GetField("wireframeImporterList", flags).GetValue(import), ComponentModel.BindingList(Of Global.Aegis.WireframeFileImporter))
+                Dim importer = DirectCast(listed.Single(), Global.Aegis.DatamineMeshFileImporter)
+                Run(importer)
+                Dim mesh = importer.Meshes.Single()
+                Assert.Equal(4, mesh.triangleIndices.Count)
+                For Each p In Tetrahedron
+                    Assert.Contains(mesh.points, Function(q) q.EffectivelyEquals(p, 0.000001))
+                Next
+            End Using
         End Sub
 
         <Fact>

@@ -56,11 +56,12 @@ Namespace UU_IO.Datamine.Writers
                 ' the points that come before it.
                 pointIndexOffset = pointIndexOffset + mesh.points.Count
             Next
-            ' Both file name properties stay empty until write has run.
-            _PointFileName = String.Format("{0}_Points", fileName)
+            ' Both file name properties stay empty until write has run. The pair is named as the
+            ' wireframe import looks for it: the prefix with "pt.dm" and with "tr.dm".
+            _PointFileName = String.Format("{0}pt.dm", fileName)
             Dim pointWriter As New DataminePointWriter(PointFileName, points, scaleFactor)
             pointWriter.write()
-            _TriangleFileName = String.Format("{0}_Triangles", fileName)
+            _TriangleFileName = String.Format("{0}tr.dm", fileName)
             Dim triangleWriter As New TriangleInteriorValueWriter(TriangleFileName, triangleData)
             With triangleWriter
                 .ValueFieldName = TriangleIDFieldName
