@@ -103,15 +103,6 @@ Namespace Aegis.MainWindow
             End Using
         End Sub
 
-        Private Shared Iterator Function Flatten(nodes As DevComponents.AdvTree.NodeCollection) As IEnumerable(Of DevComponents.AdvTree.Node)
-            For Each node As DevComponents.AdvTree.Node In nodes
-                Yield node
-                For Each child In Flatten(node.Nodes)
-                    Yield child
-                Next
-            Next
-        End Function
-
         <Fact>
         Public Sub DriftApproximationComputesAroundTheWireframePickedInItsWireframeTree()
             Using window As New RibbonWindow()
@@ -139,7 +130,8 @@ Namespace Aegis.MainWindow
                         Dim tree = Member(Of Global.Aegis.LightProjectTree)(form, "ScenariosTree")
                         Dim view = Member(Of Global.Aegis.HoleLayoutControl)(form, "HoleLayoutControl1")
                         Dim click = view.GetType().GetMethod("OnMouseClick", Flags)
-                        For Each ring In Flatten(tree.Nodes).OfType(Of Global.Aegis.LightProjectTree.RingNode)().ToList()
+                        ' The active scenario's ring set's rings, one after the other.
+                        For Each ring In tree.Nodes(0).Nodes(0).Nodes.Cast(Of DevComponents.AdvTree.Node)().ToList()
                             tree.SelectedNode = ring
                             Application.DoEvents()
                             click.Invoke(view, {New MouseEventArgs(MouseButtons.Left, 1, view.Width \ 2, view.Height \ 2, 0)})
