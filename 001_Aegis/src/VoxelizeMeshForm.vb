@@ -57,8 +57,7 @@ Public Class VoxelizeMeshForm
     End Sub
 
     Private Sub defineUnitInputs()
-        ' The edge is shown in metres, or feet in an imperial project (the unit indices 1 and 3 were
-        ' feet and inches here, so a typed 0.5 asked for a grid too fine to be counted).
+        ' The edge is shown in metres, or in feet in an imperial project.
         ControlExtensions.Initialize(dui_voxel_edge_length, New LengthConverter(Length.Unit.m, Length.Unit.ft), Length.Unit.m, Length.Unit.ft, _global.ActiveProject.Metric, 3) '' DANGER Cannot be larger than 3!!!!
         ' Raises the designer's minimum of 0.0, so a zero edge length is not accepted.
         dui_voxel_edge_length.MinBaseValue = 0.001
