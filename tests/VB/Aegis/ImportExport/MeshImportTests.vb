@@ -25,9 +25,12 @@ Namespace Aegis.ImportExport
             If Directory.Exists(_folder) Then Directory.Delete(_folder, True)
         End Sub
 
+        ''' <summary>Runs the importer to its end; its end is posted back to this thread (whose own context comes back after).</summary>
         Private Shared Sub Run(importer As Global.Aegis.WireframeFileImporter)
+            Dim previous = Threading.SynchronizationContext.Current
             TestUIThread.Enter()
             importer.RunWorkerAsync()
+            Threading.SynchronizationContext.SetSynchronizationContext(previous)
             Assert.True(TestUIThread.WaitFor(Function() Not importer.IsBusy))
         End Sub
 

@@ -47,7 +47,6 @@ Namespace Aegis.MainWindow
         <Fact>
         Public Sub VoxelizingTakesTheEdgeTypedInTheProjectsUnitAndOkAddsTheResult()
             Using window As New RibbonWindow()
-                TestUIThread.Enter()
                 ' The form the voxelize tool opens on the wireframe picked.
                 Dim form As New Global.Aegis.VoxelizeMeshForm(window.Settings, window.Mesh)
                 form.Show()
@@ -60,6 +59,7 @@ Namespace Aegis.MainWindow
                 box.Text = "2"
                 Member(Of ButtonX)(form, "btn_start_stop").Focus()
                 Assert.Equal(0.6096, edge.BaseValue, 6)
+                TestUIThread.Enter()
                 Member(Of ButtonX)(form, "btn_start_stop").PerformClick()
                 Dim ok = Member(Of ButtonX)(form, "btn_ok")
                 Assert.True(TestUIThread.WaitFor(Function() ok.Enabled))
@@ -74,7 +74,6 @@ Namespace Aegis.MainWindow
         <Fact>
         Public Sub SplitMeshCutsThePickedWireframeAtTheTickedRingsAndOkAddsThePieces()
             Using window As New RibbonWindow()
-                TestUIThread.Enter()
                 Dim form = window.Click(Of Global.Aegis.SplitMeshForm)("MeshSplitButton")
                 ' The rings are handed on as the ring tree's tick handler does (its ring rows show their check box in
                 ' another cell than the one it reads back), then the stope is picked in the wireframe tree.
@@ -83,6 +82,7 @@ Namespace Aegis.MainWindow
                 rings.Controller.UpdateSelectedRings(rings.Controller.Scenario.RingSets.Single().RingEntities.ToList())
                 Dim meshes = Member(Of Global.Aegis.WireframeComboTree)(form, "WireframeComboTree1")
                 Member(Of Control)(form, "textbox_group_name").Text = "Stope pieces"
+                TestUIThread.Enter()
                 meshes.Tree.SelectedNode = meshes.Nodes(1).Nodes(0)
                 Dim ok = Member(Of ButtonX)(form, "okButton")
                 Assert.True(TestUIThread.WaitFor(Function() ok.Enabled))
@@ -106,8 +106,11 @@ Namespace Aegis.MainWindow
         <Fact>
         Public Sub DriftApproximationComputesAroundTheWireframePickedInItsWireframeTree()
             Using window As New RibbonWindow()
-                TestUIThread.Enter()
                 Dim form = window.Click(Of Global.Aegis.DriftApproximationForm)("driftApproximationButton")
+                ' The form posts its work back to the context it was made on; Mono's hands posts to the thread that
+                ' first made one, so the test thread's own stands in for it.
+                TestUIThread.Enter()
+                form.GetType().GetField("uiSynchronizationContext", Flags).SetValue(form, Threading.SynchronizationContext.Current)
                 Dim meshes = DirectCast(form.Controls.Find("meshSandComboControl", True).Single(), Global.Aegis.WireframeComboTree)
                 Dim voids = meshes.Nodes(1)
                 meshes.Tree.SelectedNode = voids.Nodes(0)
