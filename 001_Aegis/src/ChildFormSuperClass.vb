@@ -35,6 +35,15 @@ Partial Public Class ChildFormSuperClass
         _global = globalSettings
     End Sub
 
+    ''' <summary>
+    ''' Closing validates the active control alone, as on .NET (a box left for the OK button was validated as
+    ''' focus left it): Mono's close validates every control, disabled or never entered, so the parameter windows
+    ''' recorded each box's shown value (NaN where the rings differ or the box is off) over the rings' parameters.
+    ''' </summary>
+    Public Overrides Function ValidateChildren() As Boolean
+        Return Validate()
+    End Function
+
     ''' <summary>The settings' remembered choices (folders, filters) the child forms read and write.</summary>
     Protected ReadOnly Property StringMap As Dictionary(Of String, String)
         Get

@@ -104,4 +104,13 @@ Public Class DetonatorComboCellEditor
         End Sub
     End Class
 
+    ''' <summary>The column hands the stored detonators in through its EditorParams; the cell's value is the chosen item's facade.</summary>
+    Public Sub New(arguments As InputArguments)
+        _DatabaseDetonators = arguments.DatabaseDetonators
+        _GridDetonators = New BindingList(Of DetonatorComboCellEditorItem)
+        DisplayMember = DetonatorComboCellEditorItem.PI_NAME
+        ValueMember = DetonatorComboCellEditorItem.PI_DETONATOR_FACADE
+        DataSource = _GridDetonators
+    End Sub
+
 End Class

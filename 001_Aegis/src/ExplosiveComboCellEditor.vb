@@ -99,6 +99,15 @@ Public Class ExplosiveComboCellEditor
         End Sub
     End Class
 
+    ''' <summary>The column hands the stored explosives in through its EditorParams; the cell's value is the chosen item's facade.</summary>
+    Public Sub New(arguments As InputArguments)
+        m_databaseExplosives = arguments.DatabaseExplosives
+        m_items = New BindingList(Of ExplosiveComboCellEditorItem)
+        DisplayMember = ExplosiveComboCellEditorItem.PI_NAME
+        ValueMember = ExplosiveComboCellEditorItem.PI_EXPLOSIVE_FACADE
+        DataSource = m_items
+    End Sub
+
     Private Sub UpdateDataSource()
 
         ' Without stored explosives the previous items and selection stay as they are.

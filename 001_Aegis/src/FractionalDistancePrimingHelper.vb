@@ -16,6 +16,18 @@ Public Class FractionalDistancePrimingHelper
     Public Property IsMetric As Boolean
 #End Region
 
+    ''' <summary>
+    ''' Joins the helper to its text box: the box takes the helper's key-press and paste rules, and its text is
+    ''' rewritten when validated. Entries are split on the culture's list separator.
+    ''' </summary>
+    Public Sub New(textBox As CalteNor.Common.BindingComponents.StromaTextbox)
+        _textBox = textBox
+        _separator = Globalization.CultureInfo.CurrentCulture.TextInfo.ListSeparator(0)
+        _textBox.KeyPressEventHandler = New FractionalKeyPressEventHandler()
+        _textBox.PasteEventHandler = New FractionalPasteEventHandler()
+        AddHandler _textBox.Validating, AddressOf TextBox_Validating
+    End Sub
+
 #Region "Eventhandlers"
 
     Private Sub TextBox_Validating(sender As Object, e As CancelEventArgs)

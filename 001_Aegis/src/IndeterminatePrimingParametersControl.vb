@@ -145,7 +145,7 @@ Public Class IndeterminatePrimingParametersControl
     ''' <summary>
     ''' Contains the values that need to be saved to the parameter
     ''' </summary>
-    Private _PendingChanges As Dictionary(Of String, Object)
+    Private _PendingChanges As New Dictionary(Of String, Object)
 
     ''' <summary>
     ''' Indicates whether the control has completed initialization
@@ -159,6 +159,11 @@ Public Class IndeterminatePrimingParametersControl
     Private fractionalSpacingHelper As FractionalDistancePrimingHelper
 
 #End Region
+
+    Public Sub New()
+        InitializeComponent()
+        fractionalSpacingHelper = New FractionalDistancePrimingHelper(FractionalSpacingTextbox)
+    End Sub
 
 #Region "Populate Controls"
 

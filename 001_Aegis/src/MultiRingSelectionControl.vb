@@ -18,7 +18,7 @@ Public Class MultiRingSelectionControl
     Public Event SelectedRingChanged(sender As Object, e As EventArgs)
 
     Private WithEvents _list As ListView
-    Private ReadOnly _rings As New ObservableCollection(Of RingEntity)
+    Private ReadOnly _rings As New UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of RingEntity)
     Private _dataSource As IEnumerable(Of RingEntity)
     Private _ringSet As RingSet
     Private _selectedRing As RingEntity
@@ -35,7 +35,7 @@ Public Class MultiRingSelectionControl
 #Region "What is shown"
     ''' <summary>The checked rings, in the order of the rows.</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public ReadOnly Property Rings As ObservableCollection(Of RingEntity)
+    Public ReadOnly Property Rings As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of RingEntity)
         Get
             Return _rings
         End Get

@@ -13,6 +13,15 @@ Public Class PrimerComboCellEditor
 		End Sub
 	End Class
 
+	''' <summary>The column hands the stored primers in through its EditorParams; the cell's value is the chosen item's facade.</summary>
+	Public Sub New(arguments As InputArguments)
+		databasePrimers = arguments.DatabasePrimers
+		comboItems = New BindingList(Of PrimerComboCellEditorItem)
+		DisplayMember = PrimerComboCellEditorItem.PI_NAME
+		ValueMember = PrimerComboCellEditorItem.PI_PRIMER_FACADE
+		DataSource = comboItems
+	End Sub
+
 	Dim databasePrimers As IEnumerable(Of Primer)
 
 	Dim comboItems As BindingList(Of PrimerComboCellEditorItem)

@@ -154,25 +154,25 @@ Public Class PrimingPointGrid
 		grid_priming_points.PrimaryGrid.MultiSelect = True
 
 		'Set the DataPropertyName to the appropriate items from PrimingPointGridBindingRow!
-		col_charge = New GridColumn(My.Resources.UI_Strings.str_Charge4) With {.DataPropertyName = "ChargeIdentity", .ReadOnly = True, .AutoSizeMode = ColumnAutoSizeMode.Fill}
-		col_slot = New GridColumn(My.Resources.UI_Strings.str_Slot) With {.DataPropertyName = "SlotDescription", .ReadOnly = True, .AutoSizeMode = ColumnAutoSizeMode.Fill}
-		col_hole = New GridColumn(My.Resources.UI_Strings.str_Hole) With {.DataPropertyName = "Hole.DisplayUnit", .ReadOnly = True, .AutoSizeMode = ColumnAutoSizeMode.Fill}
-		col_blast = New GridColumn(My.Resources.UI_Strings.str_Blast) With {.DataPropertyName = "BlastIdentity", .ReadOnly = True, .AutoSizeMode = ColumnAutoSizeMode.Fill}
+		col_charge = New GridColumn(My.Resources.UI_Strings.str_Charge4) With {.DataPropertyName = PrimingPointGridBindingRow.PI_CHARGE_ID, .ReadOnly = True, .AutoSizeMode = ColumnAutoSizeMode.Fill}
+		col_slot = New GridColumn(My.Resources.UI_Strings.str_Slot) With {.DataPropertyName = PrimingPointGridBindingRow.PI_SLOT_ID, .ReadOnly = True, .AutoSizeMode = ColumnAutoSizeMode.Fill}
+		col_hole = New GridColumn(My.Resources.UI_Strings.str_Hole) With {.DataPropertyName = PrimingPointGridBindingRow.PI_HOLE_ID, .ReadOnly = True, .AutoSizeMode = ColumnAutoSizeMode.Fill}
+		col_blast = New GridColumn(My.Resources.UI_Strings.str_Blast) With {.DataPropertyName = PrimingPointGridBindingRow.PI_BLAST, .ReadOnly = True, .AutoSizeMode = ColumnAutoSizeMode.Fill}
 		' The detonator list is read once, here. If there are no settings or no active repository,
 		' the null-conditional chain hands the editor Nothing instead of throwing.
-		col_detonator_name = New GridColumn(My.Resources.UI_Strings.str_Name1) With {.DataPropertyName = "DetonatorName", .EditorType = GetType(DetonatorComboCellEditor), .EditorParams = New Object() {New DetonatorComboCellEditor.InputArguments(app_settings?.ActiveRepository?.Detonators?.Items())}, .ReadOnly = False, .AutoSizeMode = ColumnAutoSizeMode.Fill}
+		col_detonator_name = New GridColumn(My.Resources.UI_Strings.str_Name1) With {.DataPropertyName = PrimingPointGridBindingRow.PI_DETONATOR, .EditorType = GetType(DetonatorComboCellEditor), .EditorParams = New Object() {New DetonatorComboCellEditor.InputArguments(app_settings?.ActiveRepository?.Detonators?.Items())}, .ReadOnly = False, .AutoSizeMode = ColumnAutoSizeMode.Fill}
 		col_detonator_id = New GridColumn(My.Resources.UI_Strings.str_ID1) With {.DataPropertyName = "DetonatorID", .ReadOnly = True, .AutoSizeMode = ColumnAutoSizeMode.Fill}
 		col_primer_id = New GridColumn(My.Resources.UI_Strings.str_ID1) With {.DataPropertyName = "PrimerID", .ReadOnly = True, .AutoSizeMode = ColumnAutoSizeMode.Fill}
 		' This is the only unit-aware column. The units, digits and trailing-zero settings in
 		' UpdateGridSettings therefore apply only to position.
-		col_position = New GridColumnDoubleWithUnits(My.Resources.UI_Strings.str_Position) With {.UnitConverter = New UUBase.Common.Math.Units.LengthConverter(1), .DisplayTrailingZeros = True, .DefaultImperialUnit = 3, .DefaultMetricUnit = 1, .DataPropertyName = "PrimingPointPosition", .AutoSizeMode = ColumnAutoSizeMode.Fill, .FillWeight = 100}
+		col_position = New GridColumnDoubleWithUnits(My.Resources.UI_Strings.str_Position) With {.UnitConverter = New UUBase.Common.Math.Units.LengthConverter(1), .DisplayTrailingZeros = True, .DefaultImperialUnit = 3, .DefaultMetricUnit = 1, .DataPropertyName = PrimingPointGridBindingRow.PI_POSITION, .AutoSizeMode = ColumnAutoSizeMode.Fill, .FillWeight = 100}
 		' The order column drives sorting ascending but shows no sort arrow, so rows follow
-		' OrderPosition without signalling that a sort is active.
-		col_order = New GridColumn(My.Resources.UI_Strings.str_Order) With {.SortIndicator = SortIndicator.None, .SortDirection = DevComponents.DotNetBar.SuperGrid.SortDirection.Ascending, .DataPropertyName = "OrderPosition", .ReadOnly = True, .AutoSizeMode = ColumnAutoSizeMode.Fill, .FillWeight = 100}
+		' OrderedIndex without signalling that a sort is active.
+		col_order = New GridColumn(My.Resources.UI_Strings.str_Order) With {.SortIndicator = SortIndicator.None, .SortDirection = DevComponents.DotNetBar.SuperGrid.SortDirection.Ascending, .DataPropertyName = PrimingPointGridBindingRow.PI_ORDERED_INDEX, .ReadOnly = True, .AutoSizeMode = ColumnAutoSizeMode.Fill, .FillWeight = 100}
 		' Like the detonator editor, the primer list is taken once at assembly and becomes Nothing
 		' when no repository is active.
-		col_primer_name = New GridColumn(My.Resources.UI_Strings.str_Name1) With {.DataPropertyName = "PrimerName", .EditorType = GetType(PrimerComboCellEditor), .EditorParams = New Object() {New PrimerComboCellEditor.InputArguments(app_settings?.ActiveRepository?.Primers?.Items())}, .ReadOnly = False, .AutoSizeMode = ColumnAutoSizeMode.AllCells}
-		col_delay = New GridColumn(My.Resources.UI_Strings.str_Delay_ms) With {.DataPropertyName = "totalMS", .EditorType = GetType(System.Windows.Forms.TextBox), .AutoSizeMode = ColumnAutoSizeMode.AllCells}
+		col_primer_name = New GridColumn(My.Resources.UI_Strings.str_Name1) With {.DataPropertyName = PrimingPointGridBindingRow.PI_PRIMER, .EditorType = GetType(PrimerComboCellEditor), .EditorParams = New Object() {New PrimerComboCellEditor.InputArguments(app_settings?.ActiveRepository?.Primers?.Items())}, .ReadOnly = False, .AutoSizeMode = ColumnAutoSizeMode.AllCells}
+		col_delay = New GridColumn(My.Resources.UI_Strings.str_Delay_ms) With {.DataPropertyName = PrimingPointGridBindingRow.PI_DELAY, .EditorType = GetType(System.Windows.Forms.TextBox), .AutoSizeMode = ColumnAutoSizeMode.AllCells}
 		col_delay_number = New GridColumn(My.Resources.UI_Strings.str_Delay_Number) With {.DataPropertyName = "DelayNumber", .EditorType = GetType(System.Windows.Forms.TextBox), .AutoSizeMode = ColumnAutoSizeMode.AllCells}
 		col_delay_number.CellStyles.Default.Alignment = Alignment.MiddleCenter
 		col_delay.CellStyles.Default.Alignment = Alignment.MiddleCenter
@@ -194,7 +194,7 @@ Public Class PrimingPointGrid
 		grid_priming_points.PrimaryGrid.Columns.Add(col_primer_id)
 		grid_priming_points.PrimaryGrid.Columns.Add(col_primer_name)
 
-		' Clearing first leaves OrderPosition as the only sort key, so no column added earlier can
+		' Clearing first leaves OrderedIndex as the only sort key, so no column added earlier can
 		' take part in the sort.
 		grid_priming_points.PrimaryGrid.SortColumns.Clear()
 		grid_priming_points.PrimaryGrid.SortColumns.Add(col_order)

@@ -32,7 +32,9 @@ Public Class PrimingPointGridViewModel
         AddHandler _primingPointProject.ActiveProjectChanged, AddressOf UpdateGridSettingsReference
         AddHandler _primingPointProject.ActiveRingChanged, AddressOf OnActiveSelectedRingChanged
         AddHandler _primingPointProject.ActiveRingEntityPrimingPointCollectionChanged, Sub() UpdateAllTheRows()
-        AddHandler _primingPointProject.ActivePrimingPointChanged, Sub() UpdateSelectedRows()
+        AddHandler _primingPointProject.ActivePrimingPointChanged, AddressOf OnActivePrimingPointChanged
+        AddHandler _primingPointProject.ActiveChargeChanged, AddressOf OnActiveChargeChanged
+        AddHandler _primingPointProject.ActiveHoleChanged, AddressOf OnSelectedHoleChanged
         UpdateGridSettingsReference(Nothing)
     End Sub
 

@@ -25,7 +25,7 @@ Public Class PrimingRuleGrid
 
     Public Sub New()
         MyBase.New()
-        RowContextMenu = _menu
+        AddHandler MouseClick, AddressOf ShowMenu
         AddHandler _menu.NewRowPressed, Sub() Controller.Rules?.Add(New PrimingRule())
         AddHandler _menu.DeletePressed, Sub() ForEachSelectedRule(AddressOf Controller.DeleteRule)
         AddHandler _menu.DuplicatePressed, Sub() ForEachSelectedRule(Sub(rule) Controller.Rules.Add(rule.Clone()))
@@ -107,6 +107,13 @@ Public Class PrimingRuleGrid
             Next
         End Sub
     End Class
+
+    ''' <summary>A right click anywhere in the table opens the menu, so the first rule can be added to an empty table.</summary>
+    Private Sub ShowMenu(sender As Object, e As MouseEventArgs)
+        If e.Button <> MouseButtons.Right Then Return
+        _menu.RowSelected = PrimaryGrid.SelectedRowCount > 0
+        _menu.Popup(MousePosition, PrimaryGrid)
+    End Sub
 
     Private Sub ForEachSelectedRule(action As Action(Of PrimingRule))
         Dim rules = PrimaryGrid.GetSelectedRows().OfType(Of GridRow)().Select(Function(r) TryCast(r.DataItem, PrimingRule)).Where(Function(r) r IsNot Nothing).ToList()

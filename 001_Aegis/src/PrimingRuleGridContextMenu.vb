@@ -35,6 +35,22 @@ Public Class PrimingRuleGridContextMenu
 
 #End Region
 
+    ''' <summary>The menu's entries: new row, delete, duplicate, copy and paste, each raising its event.</summary>
+    Public Sub New()
+        m_new_row_button = MenuEntry(My.Resources.UI_Strings.str_Add_New_Row, AddressOf OnNewRowPressed)
+        m_delete_rows_button = MenuEntry(My.Resources.UI_Strings.str_Delete, AddressOf OnDeletePressed)
+        m_duplicate_rows_button = MenuEntry(My.Resources.UI_Strings.str_Duplicate, AddressOf OnDuplicatePressed)
+        m_copy_button = MenuEntry(My.Resources.UI_Strings.str_Copy, AddressOf OnCopyPressed)
+        m_paste_cells_button = MenuEntry(My.Resources.UI_Strings.str_Paste, AddressOf OnPastePressed)
+        SubItems.AddRange({m_new_row_button, m_delete_rows_button, m_duplicate_rows_button, m_copy_button, m_paste_cells_button})
+    End Sub
+
+    Private Shared Function MenuEntry(text As String, handler As EventHandler) As DevComponents.DotNetBar.ButtonItem
+        Dim entry As New DevComponents.DotNetBar.ButtonItem(String.Empty, text)
+        AddHandler entry.Click, handler
+        Return entry
+    End Function
+
 #Region "Properties"
     ''' <summary>
     ''' Set by the owning screen. While false, copy, delete and duplicate stay greyed out even if

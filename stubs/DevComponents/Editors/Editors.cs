@@ -60,7 +60,12 @@ namespace DevComponents.Editors
     public class DoubleInput : NumericInputBase
     {
         public DoubleInput() { DecimalPlaces = 2; }
-        public new double Value { get => (double)base.Value; set => base.Value = (decimal)value; }
+        /// <summary>A value past the range (such as Double.MaxValue for "no limit") shows as the range's end.</summary>
+        public new double Value
+        {
+            get => (double)base.Value;
+            set => base.Value = value >= (double)Maximum ? Maximum : value <= (double)Minimum ? Minimum : (decimal)value;
+        }
         public double MinValue { get => (double)Minimum; set => Minimum = (decimal)value; }
         public double MaxValue { get => (double)Maximum; set => Maximum = (decimal)value; }
         public new double Increment { get => (double)base.Increment; set => base.Increment = (decimal)value; }

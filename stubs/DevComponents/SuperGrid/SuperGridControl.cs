@@ -718,7 +718,10 @@ namespace DevComponents.DotNetBar.SuperGrid
                 c.BringToFront();
                 c.Focus();
             }
-            editor.BeginEdit(selectAll);
+            // What the editor does to make itself ready (filling its list) is no change of the user's.
+            editor.SuspendUpdate = true;
+            try { editor.BeginEdit(selectAll); }
+            finally { editor.SuspendUpdate = false; }
             Invalidate();
             return true;
         }
