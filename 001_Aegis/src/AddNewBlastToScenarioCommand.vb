@@ -35,6 +35,9 @@ Public Class AddNewBlastToScenarioCommand
         If myBlast Is Nothing Then
             myBlast = New Blast(myScenario.GetUniqueBlastName())
             myBlast.Color = myScenario.GetNextBlastColor(Nothing)
+            ' The project's sequencing and timing, as the create-blast window gives its new blast.
+            myBlast.SequencingParameters = myScenario.Project?.SequencingParameters?.Clone()
+            myBlast.TimingParameters = myScenario.Project?.TimingParameters?.Clone()
         End If
         myScenario.Blasts.Add(myBlast)
         If myScenario.ActiveBlast Is Nothing Then

@@ -586,6 +586,11 @@ Public Class BlastColorTreeControl
 #End Region
 
 #Region "Methods"
+    Public Sub New()
+        InitializeComponent()
+        BuildColumns()
+    End Sub
+
     Public Sub Initialize(scenario As Scenario, active_ring_set As RingSet)
         ' A Nothing scenario is ignored, and the previous scenario and tree stay as they are.
         If scenario IsNot Nothing

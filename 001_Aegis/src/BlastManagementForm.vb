@@ -38,11 +38,11 @@ Public Class BlastManagementForm
             ' Cleared before adding, because a second binding on the same property would make Add
             ' throw.
             btn_realistic_view.DataBindings.Clear()
-            btn_realistic_view.DataBindings.Add(New System.Windows.Forms.Binding("Checked", _viewModel.Settings.PlanViewSettings, "RealisticView", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+            btn_realistic_view.DataBindings.Add(New System.Windows.Forms.Binding("Checked", _viewModel.Settings.PlanViewSettings, BlastManagementPlanViewSettings.PI_IS_REALISTIC, True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
             btn_relative_view.DataBindings.Clear()
-            btn_relative_view.DataBindings.Add(New System.Windows.Forms.Binding("Checked", _viewModel.Settings.PlanViewSettings, "RelativeView", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+            btn_relative_view.DataBindings.Add(New System.Windows.Forms.Binding("Checked", _viewModel.Settings.PlanViewSettings, BlastManagementPlanViewSettings.PI_IS_RELATIVE_COLLAR, True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
             btn_relative_hole_view.DataBindings.Clear()
-            btn_relative_hole_view.DataBindings.Add(New System.Windows.Forms.Binding("Checked", _viewModel.Settings.PlanViewSettings, "RelativeHoles", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+            btn_relative_hole_view.DataBindings.Add(New System.Windows.Forms.Binding("Checked", _viewModel.Settings.PlanViewSettings, BlastManagementPlanViewSettings.PI_IS_RELATIVE_HOLE, True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
 
             ' These Enabled states follow the view model's properties as they change. Merge and
             ' delete are only enabled while blasts exist.

@@ -122,8 +122,9 @@ Public Class BlastRingViewControl
 
         With btn_ring
             .DataBindings.Clear()
-            .DataBindings.Add(New Binding("Text", ViewModel, "ActiveRing.Id", True, DataSourceUpdateMode.OnPropertyChanged))
-            .DataBindings.Add(New Binding("DisplayItems", ViewModel, "Rings", True, DataSourceUpdateMode.OnPropertyChanged))
+            ' The ring shows by its id (its ToString); Mono binds no "ActiveRing.Id" path while there is no ring.
+            .DataBindings.Add(New Binding("Text", ViewModel, "ActiveRing", True, DataSourceUpdateMode.OnPropertyChanged))
+            .DataBindings.Add(New Binding("Items", ViewModel, "Rings", True, DataSourceUpdateMode.OnPropertyChanged))
         End With
 
         AddHandler btn_cm_measure.Click, AddressOf btn_cm_measure_Click

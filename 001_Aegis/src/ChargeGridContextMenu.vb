@@ -47,12 +47,6 @@ Public Class ChargeGridContextMenu
     SubItems.AddRange({_copy, _updateLabel, _delete, _updateCollar, _updateToe, _updateLength, _updateDiameter, _updateExplosive, _updateBlast, _viewLabel, _viewExplosive})
   End Sub
 
-  Private Shared Function MenuEntry(text As String, handler As EventHandler) As ButtonItem
-    Dim entry As New ButtonItem(String.Empty, text)
-    AddHandler entry.Click, handler
-    Return entry
-  End Function
-
 
   ''' <summary>
   ''' Menu items are rebuilt and enabled first, then Popup decides edit visibility and may return

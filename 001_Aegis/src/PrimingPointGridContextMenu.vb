@@ -42,12 +42,6 @@ Public Class PrimingPointGridContextMenu
     SubItems.AddRange({_copy, _updateLabel, _delete, _updateDelay, _updateDelayNumber, _updateDetonator, _updatePrimer, _updatePosition, _viewLabel, _viewDetonator, _viewPrimer})
   End Sub
 
-  Private Shared Function MenuEntry(text As String, handler As EventHandler) As DevComponents.DotNetBar.ButtonItem
-    Dim entry As New DevComponents.DotNetBar.ButtonItem(String.Empty, text)
-    AddHandler entry.Click, handler
-    Return entry
-  End Function
-
 
   ''' <summary>
   ''' View items must be set before Popup, which may return without showing the menu.

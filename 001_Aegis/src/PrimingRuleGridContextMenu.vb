@@ -45,12 +45,6 @@ Public Class PrimingRuleGridContextMenu
         SubItems.AddRange({m_new_row_button, m_delete_rows_button, m_duplicate_rows_button, m_copy_button, m_paste_cells_button})
     End Sub
 
-    Private Shared Function MenuEntry(text As String, handler As EventHandler) As DevComponents.DotNetBar.ButtonItem
-        Dim entry As New DevComponents.DotNetBar.ButtonItem(String.Empty, text)
-        AddHandler entry.Click, handler
-        Return entry
-    End Function
-
 #Region "Properties"
     ''' <summary>
     ''' Set by the owning screen. While false, copy, delete and duplicate stay greyed out even if

@@ -208,10 +208,10 @@ Partial Public Class Project
     Private _PrimingParameters As PrimingParameters
 
     Public Const TIMING_PARAMETERS_PROPERTY_IDENTIFIER = "TimingParameters"
-    Private _TimingParameters As TimingParameters
+    Private _TimingParameters As New TimingParameters
 
     Public Const SEQUENCING_PARAMETERS_PROPERTY_IDENTIFIER = "SequencingParameters"
-    Private _SequencingParameters As SequencingParameters
+    Private _SequencingParameters As New SequencingParameters
 
     Public Const DEFAULT_STOPE_OUTLINE_PROPERTY_IDENTIFIER = "DefaultStopeOutline"
     Private _DefaultStopeOutline As AegisMesh

@@ -5,10 +5,10 @@ Imports UUBase.Rendering
 
 Partial Public Class RelativeHolesPositions
     Private LastRingSet As RingSet
-    Private RingEntityRelations As Dictionary(Of RingEntity, RingEntityRelation)
-    Private RingEntityScreenRadii As Dictionary(Of RingEntity, Double)
-    Private HolePositionsDict As Dictionary(Of RingEntity, List(Of RelativeHolePosition)) ' Dictionary of holes with their position for each ring entity. This represents the holes positions in 3D model.
-    Private RelHolePositions_Radii As Dictionary(Of RingEntity, Double)
+    Private RingEntityRelations As New Dictionary(Of RingEntity, RingEntityRelation)
+    Private RingEntityScreenRadii As New Dictionary(Of RingEntity, Double)
+    Private HolePositionsDict As New Dictionary(Of RingEntity, List(Of RelativeHolePosition)) ' Dictionary of holes with their position for each ring entity. This represents the holes positions in 3D model.
+    Private RelHolePositions_Radii As New Dictionary(Of RingEntity, Double)
     Private RelHolePositions_UniformedRadius As Double
     Private LastViewport As Viewport
     Private LastSettings As HolesPositioningSettings
@@ -21,7 +21,7 @@ Partial Public Class RelativeHolesPositions
     ''' GetScreenPosition.
     ''' </summary>
     Private ForceCalculatingHolesPositions As Boolean
-    Private HolesDictionary As Dictionary(Of Hole, ScreenHole)
+    Private HolesDictionary As New Dictionary(Of Hole, ScreenHole)
 
     Private Const TOTAL_ACCEPTABLE_LENGTH_DIFFERENCE As Double = 1.0E-05
 
@@ -288,7 +288,9 @@ Partial Public Class RelativeHolesPositions
             End If
             Dim position As Double = entry.Item1
             Dim relHole As Hole = entry.Item2
-            If (position <= 0.0) Then
+            ' A hole before the reference that lies on it (position 0, a fan's hole collared on the reference
+            ' line) is placed on this side: the other side lays out only the holes after the reference.
+            If (position < 0.0) Then
                 Continue For
             End If
             Dim hp_3DModel As Point3 = Me.ObtainHolePosition(relHole, positiveHoles, position, ringLine, radius, settings)
@@ -357,17 +359,11 @@ Partial Public Class RelativeHolesPositions
             If (entry.Item2 Is Nothing) Then
                 Continue For
             End If
-            Dim position As Double = entry.Item1
             Dim relHole As Hole = entry.Item2
-            If (position > 0.0) Then
-                ' Results are matched by reference and returned in relti order, without the
-                ' reference entry.
-                Dim match As RelativeHolePosition = positiveHoles.Where(Function(e As RelativeHolePosition) e.relHole Is relHole).Single()
-                result.Add(New RelativeHolePosition(entry.Item2, match.holePos3DModel))
-            Else
-                Dim match As RelativeHolePosition = negativeHoles.Where(Function(e As RelativeHolePosition) e.relHole Is relHole).Single()
-                result.Add(New RelativeHolePosition(entry.Item2, match.holePos3DModel))
-            End If
+            ' Results are matched by reference, on whichever side the hole was placed, and returned in relti
+            ' order, without the reference entry.
+            Dim match As RelativeHolePosition = positiveHoles.Concat(negativeHoles).Where(Function(e As RelativeHolePosition) e.relHole Is relHole).Single()
+            result.Add(New RelativeHolePosition(entry.Item2, match.holePos3DModel))
         Next
         holesPositionDict.Add(re, result)
     End Sub
@@ -663,7 +659,7 @@ Partial Public Class RelativeHolesPositions
         ''' the most negative. Fractions are of holesTotalLength and are multiplied by a radius to
         ''' give distances along the ring line.
         ''' </summary>
-        Public relti As List(Of Tuple(Of Double, Hole))
+        Public relti As New List(Of Tuple(Of Double, Hole))
 
         Public relPos_3DModel As Point3
     End Class

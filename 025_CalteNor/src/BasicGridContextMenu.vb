@@ -12,4 +12,11 @@ Public Class BasicGridContextMenu
         MyBase.Popup(p)
     End Sub
 
+    ''' <summary>An entry of the menu, its click joined to the handler.</summary>
+    Protected Shared Function MenuEntry(text As String, handler As EventHandler) As ButtonItem
+        Dim entry As New ButtonItem(String.Empty, text)
+        AddHandler entry.Click, handler
+        Return entry
+    End Function
+
 End Class
