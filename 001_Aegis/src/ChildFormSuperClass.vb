@@ -35,13 +35,25 @@ Partial Public Class ChildFormSuperClass
         _global = globalSettings
     End Sub
 
+    Private Const WM_CLOSE As Integer = &H10
+    Private _closing As Boolean
+
     ''' <summary>
     ''' Closing validates the active control alone, as on .NET (a box left for the OK button was validated as
     ''' focus left it): Mono's close validates every control, disabled or never entered, so the parameter windows
     ''' recorded each box's shown value (NaN where the rings differ or the box is off) over the rings' parameters.
     ''' </summary>
+    Protected Overrides Sub WndProc(ByRef m As Message)
+        _closing = m.Msg = WM_CLOSE
+        Try
+            MyBase.WndProc(m)
+        Finally
+            _closing = False
+        End Try
+    End Sub
+
     Public Overrides Function ValidateChildren() As Boolean
-        Return Validate()
+        Return If(_closing, Validate(), MyBase.ValidateChildren())
     End Function
 
     ''' <summary>The settings' remembered choices (folders, filters) the child forms read and write.</summary>
