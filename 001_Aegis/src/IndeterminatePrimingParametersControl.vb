@@ -160,6 +160,7 @@ Public Class IndeterminatePrimingParametersControl
 
 #End Region
 
+    ''' <summary>The control, its fractional spacing box joined to the helper that reads and writes it.</summary>
     Public Sub New()
         InitializeComponent()
         fractionalSpacingHelper = New FractionalDistancePrimingHelper(FractionalSpacingTextbox)
