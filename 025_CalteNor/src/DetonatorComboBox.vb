@@ -20,7 +20,7 @@ Public Class DetonatorComboBox
     ''' <summary>
     ''' The fixed object used for representing null
     ''' </summary>
-    Dim _emptyDetonator As DetonatorListItemObject
+    Dim _emptyDetonator As New DetonatorListItemObject(Nothing)
 
     ''' <summary>
     ''' The BindingList items in LoadDetonatorList
@@ -182,6 +182,7 @@ Public Class DetonatorComboBox
         End Get
         Set(value As String)
             _emptyItemText = value
+            _emptyDetonator.EmptyDetonatorName = value
         End Set
     End Property
 #End Region

@@ -15,7 +15,7 @@ Public Class PrimerComboBox
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(str))
     End Sub
 
-    Private EmptyPrimer As PrimerListItemObject
+    Private EmptyPrimer As New PrimerListItemObject(Nothing)
 
     Private primerList As BindingList(Of PrimerListItemObject)
 
@@ -141,6 +141,7 @@ Public Class PrimerComboBox
         End Get
         Set(value As String)
             EmptyPrimerText = value
+            EmptyPrimer.EmptyPrimerName = value
         End Set
     End Property
     Private EmptyPrimerText As Object

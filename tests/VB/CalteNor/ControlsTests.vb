@@ -194,6 +194,26 @@ Namespace CalteNor
         End Sub
 
         <Fact>
+        Public Sub DetonatorAndPrimerPickersListTheirEmptyEntryFirst()
+            Dim repository As New Global.UUBase.Data.Core.Files.CompressedFlatFileRepositoryService(Global.Aegis.ProjectConstants.DefaultDatabasePath)
+            repository.Load()
+            Dim detonators As New DetonatorComboBox() With {.EmptyItemText = "---"}
+            Dim primers As New PrimerComboBox() With {.EmptyItemText = "---"}
+            Using detonatorForm = Host(detonators), primerForm = Host(primers)
+                detonators.Initialize(repository.Detonators.Items, True)
+                primers.Initialize(repository.Primers.Items, True)
+                For Each picker As ComboBox In {detonators, primers}
+                    Assert.Equal("---", picker.GetItemText(picker.Items(0)))
+                    Assert.True(picker.Items.Count > 1)
+                Next
+                detonators.SelectEmptyDetonator()
+                primers.SelectEmptyPrimer()
+                Assert.True(detonators.isEmptyDetonatorSelected)
+                Assert.True(primers.isEmptyPrimerSelected)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub EnumerationBoxOfAWindowShowsTheDescriptionsOfItsValues()
             ' The move-rings window opened from the ring-set tools.
             Using window As New Aegis.MainWindow.RibbonWindow()
