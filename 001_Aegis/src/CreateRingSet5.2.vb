@@ -121,6 +121,10 @@ Partial Public Class CreateRingSet5
         HolesParametersControl.maxHoleLengthDoubleUnitInput3Textbox.MinBaseValue = 0.1
         HolesParametersControl.maxHoleLengthDoubleUnitInput3Textbox.MaxBaseValue = Double.MaxValue
 
+        ' The fan's angles and the rotation are kept in radians and shown in degrees.
+        ControlExtensions.Initialize({HolesParametersControl.minAngleDoubleUnitInput3Textbox, HolesParametersControl.maxAngleDoubleUnitInput3Textbox, HolesParametersControl.rotationDoubleUnitInput3Textbox},
+                                     New AngleConventionConverter(), AngleConvention.Unit.Degrees, AngleConvention.Unit.Degrees, _global.ActiveProject.Metric, 1)
+
         ControlExtensions.Initialize(HolesParametersControl.intervalWidthDoubleUnitInput3Textbox,
                                      New LengthConverter(),
                                      1, 3, _global.ActiveProject.Metric, 1)

@@ -24,7 +24,6 @@ Partial Public Class CreateRingSet5
     Private _firstRingNumber As Integer
     Private _vRuleRingNamingConvention_ThreadLock As Object
     Private _useForegroundThreadRingGeneration As Boolean
-    Private _ringSet_AutoSelectRingsToGenerate As RingSet
     Private _copyFromExistingRings As Boolean
 
 #End Region
@@ -97,10 +96,11 @@ Partial Public Class CreateRingSet5
         If _cancellationTokenSource IsNot Nothing Then
             _cancellationTokenSource.Cancel()
         End If
+        ' The set the last generation previewed (or made) leaves the scenario; the new one is previewed afresh.
         SyncLock _vRuleRingNamingConvention_ThreadLock
-            If Me._ringSet_AutoSelectRingsToGenerate IsNot Nothing Then
-                _global.ActiveProject.ActiveScenario.RingSets.Remove(Me._ringSet_AutoSelectRingsToGenerate)
-                Me._ringSet_AutoSelectRingsToGenerate = Nothing
+            If Me._ringSet IsNot Nothing Then
+                _global.ActiveProject.ActiveScenario.RingSets.Remove(Me._ringSet)
+                Me._ringSet = Nothing
             End If
         End SyncLock
         SyncLock Me.dicedBunchOfNewRings
@@ -328,10 +328,11 @@ Partial Public Class CreateRingSet5
                     failedCount += 1
                 Else
                     successCount += 1
-                    ' This lock is shared with addRingSet, which clears the list under the same
-                    ' lock. The list receives a new RingEntity wrapping Ring.Clone().
+                    ' This lock is shared with addRingSet, which cancels and then clears the list under
+                    ' the same lock, so a cancelled run adds no ring to the next run's preview. The
+                    ' list receives a new RingEntity wrapping Ring.Clone().
                     SyncLock dicedBunchOfNewRings
-                        dicedBunchOfNewRings.Add(New RingEntity(newRing.Ring.Clone()))
+                        If Not cancellationToken.IsCancellationRequested Then dicedBunchOfNewRings.Add(New RingEntity(newRing.Ring.Clone()))
                     End SyncLock
                     If Not Me._useForegroundThreadRingGeneration Then dialogueContext.Post(Sub(state) RingsUpdate(), Nothing)
                 End If

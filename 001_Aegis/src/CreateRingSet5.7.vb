@@ -12,7 +12,6 @@ Partial Public Class CreateRingSet5
     Inherits ChildFormSuperClass
     Implements INotifyPropertyChanged
 
-    Private selectedPath As AegisPath
     Private lastGenThread As Thread
     Private wasRingOffsMoDe As Boolean
     Private useImpUnits As Boolean
@@ -128,9 +127,9 @@ Partial Public Class CreateRingSet5
         Dim az As Double = par.StartAzimuth * (1 - ParameterIncrement) + par.EndAzimuth * ParameterIncrement
 
         If par.PlaceRingsPerpendicular Then
-            ' The azimuth is taken from the path segment and replaces the interpolated one. CType
-            ' throws if the segment at Location is not a Line.
-            az = CType(selectedPath.getSegmentAt(Location), Line).Direction.azimuth()
+            ' The azimuth is taken from the reference line's segment and replaces the interpolated
+            ' one. CType throws if the segment at Location is not a Line.
+            az = CType(_referenceLine.getSegmentAt(Location), Line).Direction.azimuth()
         End If
 
         ' The flip here applies only to the perpendicular azimuth. The interpolated azimuth is
@@ -475,59 +474,16 @@ Partial Public Class CreateRingSet5
     End Sub
 
     ''' <summary>
-    ''' The generation finished: the drill's limits and each ring's empty, unprimed or small holes
-    ''' are reported, with the counts, lengths and masses; the generated set replaces the previewed
-    ''' one in the active scenario and becomes its active ring set, with the ring chosen before
-    ''' (else the middle one) selected.
+    ''' The generation finished: the generated set replaces the previewed one in the active scenario
+    ''' and becomes its active ring set, with the ring chosen before (else the middle one) selected;
+    ''' then the drill's limits and each ring's empty, unprimed or small holes are reported, with the
+    ''' counts, lengths and masses.
     ''' </summary>
     Private Sub ShowGenerationSummary(ByVal ringSet As RingSet, ByVal generatedCount As Integer, ByVal errorCount As Integer)
         ' A summary posted just before the window closed must not put the set back into the scenario.
         If IsDisposed Then Return
         RestoreTitle()
         SyncLock _global
-            If ringSet.Drill IsNot Nothing Then
-                If ringSet.Drill.AvailableHoleDiameters.Count = 0 Then
-                    PostNotification(String.Format(My.Resources.UI_Strings.str_Error_The_selected_drill_doesn_have, ringSet.Drill.ID), Color.Red)
-                    errorCount += 1
-                End If
-                If ringSet.Drill.MaximumHoleLength < 10.0R Then
-                    Dim lengthConverter As New LengthConverter(Length.Unit.Meter, Length.Unit.Foot)
-                    Dim metric As Boolean = _global.ActiveProject.Metric
-                    Dim maxLength As Double = If(metric, ringSet.Drill.MaximumHoleLength, lengthConverter.ConvertFromBase(ringSet.Drill.MaximumHoleLength))
-                    PostNotification(String.Format(My.Resources.UI_Strings.str_Warning_The_selected_drill_has, ringSet.Drill.ID, New UUBase.Common.Math.Rounding().Round(maxLength),
-                                                   If(metric, lengthConverter.BaseUnit, lengthConverter.TargetUnit)), Color.Blue)
-                End If
-            End If
-
-            If ringSet.RingEntities.Count = 0 Then
-                PostNotification(String.Format(My.Resources.UI_Strings.str_Error_No_rings_generated_Errors, errorCount.ToString()), Color.Red)
-            Else
-                PostNotification(My.Resources.UI_Strings.str_Ring_generation_complete & vbCrLf &
-                                 String.Format(My.Resources.UI_Strings.str_Ring_generation_complete_amount_rings, generatedCount.ToString()), Color.Black)
-                If errorCount > 0 Then PostNotification(String.Format(My.Resources.UI_Strings.str_Errors, errorCount.ToString()), Color.Red)
-
-                Dim metric As Boolean = _global.ActiveProject.Metric
-                Dim diameterConverter As New LengthConverter(Length.Unit.Millimeter, Length.Unit.Inch)
-                For Each entity As RingEntity In ringSet.RingEntities
-                    If entity.Ring Is Nothing Then Continue For
-                    If entity.Ring.GetHolesWithNoCharge().Count > 0 Then
-                        PostNotification(String.Format(My.Resources.UI_Strings.str_Warning_ring_contains_empty_holes, entity.Id), Color.Blue)
-                    End If
-                    If entity.Ring.GetHolesWithMissingPrimers().Count > 0 Then
-                        PostNotification(String.Format(My.Resources.UI_Strings.str_Warning_ring_contains_charged_holes, entity.Id), Color.Blue)
-                    End If
-                    ' Holes under 25 mm across (radius in metres).
-                    If entity.Ring.Holes.Any(Function(hole) hole.Radius * 2000.0R < 25.0R) Then
-                        PostNotification(String.Format(My.Resources.UI_Strings.str_Warning_ring_contains_holes_with, entity.Id,
-                                                       If(metric, 25.0R, diameterConverter.ConvertFromBase(25.0R)),
-                                                       If(metric, diameterConverter.BaseUnit, diameterConverter.TargetUnit)), Color.Blue)
-                    End If
-                Next
-                PostNotification(String.Format(My.Resources.UI_Strings.str_holes1, ringSet.HoleCount.ToString(), DistanceDisplayString(ringSet.LengthDrilled)), Color.Black)
-                PostNotification(String.Format(My.Resources.UI_Strings.str_charges1, ringSet.ChargeCount.ToString(), _WeightDisplayString(ringSet.MassOfExplosives)), Color.Black)
-                ringSet.AttachRingEntitiesCollectionChangedHandler()
-            End If
-
             ' The generated set takes the previewed set's place in the active scenario.
             Dim scenario As Scenario = _global.ActiveProject.ActiveScenario
             If _ringSet IsNot Nothing AndAlso _ringSet IsNot ringSet AndAlso scenario.RingSets.Contains(_ringSet) Then
@@ -537,6 +493,7 @@ Partial Public Class CreateRingSet5
             ringSet.Visible = True
             If Not scenario.RingSets.Contains(ringSet) Then scenario.RingSets.Add(ringSet)
             scenario.ActiveRingSet = ringSet
+            If ringSet.RingEntities.Count > 0 Then ringSet.AttachRingEntitiesCollectionChangedHandler()
         End SyncLock
 
         If ringSet.RingEntities.Count > 0 Then
@@ -548,6 +505,48 @@ Partial Public Class CreateRingSet5
             RemoveHandler ringSet.PropertyChanged, AddressOf _ringSet_PropertyChanged
             AddHandler ringSet.PropertyChanged, AddressOf _ringSet_PropertyChanged
             okButton.Enabled = True
+        End If
+
+        If ringSet.Drill IsNot Nothing Then
+            If ringSet.Drill.AvailableHoleDiameters.Count = 0 Then
+                PostNotification(String.Format(My.Resources.UI_Strings.str_Error_The_selected_drill_doesn_have, ringSet.Drill.ID), Color.Red)
+                errorCount += 1
+            End If
+            If ringSet.Drill.MaximumHoleLength < 10.0R Then
+                Dim lengthConverter As New LengthConverter(Length.Unit.Meter, Length.Unit.Foot)
+                Dim metric As Boolean = _global.ActiveProject.Metric
+                Dim maxLength As Double = If(metric, ringSet.Drill.MaximumHoleLength, lengthConverter.ConvertFromBase(ringSet.Drill.MaximumHoleLength))
+                PostNotification(String.Format(My.Resources.UI_Strings.str_Warning_The_selected_drill_has, ringSet.Drill.ID, New UUBase.Common.Math.Rounding().Round(maxLength),
+                                               If(metric, lengthConverter.BaseUnit, lengthConverter.TargetUnit)), Color.Blue)
+            End If
+        End If
+
+        If ringSet.RingEntities.Count = 0 Then
+            PostNotification(String.Format(My.Resources.UI_Strings.str_Error_No_rings_generated_Errors, errorCount.ToString()), Color.Red)
+        Else
+            PostNotification(My.Resources.UI_Strings.str_Ring_generation_complete & vbCrLf &
+                             String.Format(My.Resources.UI_Strings.str_Ring_generation_complete_amount_rings, generatedCount.ToString()), Color.Black)
+            If errorCount > 0 Then PostNotification(String.Format(My.Resources.UI_Strings.str_Errors, errorCount.ToString()), Color.Red)
+
+            Dim metric As Boolean = _global.ActiveProject.Metric
+            Dim diameterConverter As New LengthConverter(Length.Unit.Millimeter, Length.Unit.Inch)
+            For Each entity As RingEntity In ringSet.RingEntities
+                If entity.Ring Is Nothing Then Continue For
+                If entity.Ring.GetHolesWithNoCharge().Count > 0 Then
+                    PostNotification(String.Format(My.Resources.UI_Strings.str_Warning_ring_contains_empty_holes, entity.Id), Color.Blue)
+                End If
+                If entity.Ring.GetHolesWithMissingPrimers().Count > 0 Then
+                    PostNotification(String.Format(My.Resources.UI_Strings.str_Warning_ring_contains_charged_holes, entity.Id), Color.Blue)
+                End If
+                ' Holes under 25 mm across (radius in metres).
+                If entity.Ring.Holes.Any(Function(hole) hole.Radius * 2000.0R < 25.0R) Then
+                    PostNotification(String.Format(My.Resources.UI_Strings.str_Warning_ring_contains_holes_with, entity.Id,
+                                                   If(metric, 25.0R, diameterConverter.ConvertFromBase(25.0R)),
+                                                   If(metric, diameterConverter.BaseUnit, diameterConverter.TargetUnit)), Color.Blue)
+                End If
+            Next
+            PostNotification(String.Format(My.Resources.UI_Strings.str_holes1, ringSet.HoleCount.ToString(), DistanceDisplayString(ringSet.LengthDrilled)), Color.Black)
+            PostNotification(String.Format(My.Resources.UI_Strings.str_charges1, ringSet.ChargeCount.ToString(), _WeightDisplayString(ringSet.MassOfExplosives)), Color.Black)
         End If
     End Sub
 

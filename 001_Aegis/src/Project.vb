@@ -452,13 +452,17 @@ Partial Public Class Project
 #Region " Constructors "
 
     ''' <summary>
-    ''' A new project: a new header, its collections empty, and one scenario, the active one.
+    ''' A new project: a new header, its collections empty, one scenario, the active one, and the
+    ''' naming rules of its rings and holes.
     ''' </summary>
     Public Sub New()
         InitializeCollections()
         Header = New ProjectHeader()
         _Scenarios.Add(New Scenario(Scenario.DEFAULT_PREFIX))
         ActiveScenario = _Scenarios(0)
+        ' Rings and holes are numbered from 1 until the user sets other naming rules.
+        _HoleNamingConvention = New SequentialNamingConvention()
+        _RingNamingConvention = New RingNamingConvention(New SequentialNamingConvention())
         ResetIsDirty()
     End Sub
 

@@ -10,6 +10,7 @@ Public Class AngleDisplayTextbox3
 
     Public Sub OnPropertyChanged(ByVal str As String)
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(str))
+        If str = PI_VALUE Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
     End Sub
 
 
@@ -55,13 +56,12 @@ Public Class AngleDisplayTextbox3
             mwhValue = Val
             showValue()
             OnPropertyChanged(PI_VALUE)
-            RaiseEvent ValueChanged(Me, EventArgs.Empty)
         End Set
     End Property
 
     ''' <summary>
-    ''' Raised with PropertyChanged: a binding that listens for a property's own change event
-    ''' (Mono's) writes the value back through it.
+    ''' Raised with PropertyChanged of the value, whether set or typed: a binding that listens for a
+    ''' property's own change event (Mono's) writes the value back through it.
     ''' </summary>
     Public Event ValueChanged As EventHandler
 

@@ -97,24 +97,30 @@ Public Class AddRingParametersControl
 #End Region
 
 #Region "Methods"
+    Public Sub New()
+        InitializeComponent()
+        ' Rings are placed at burden distances and square to the reference line until the user picks otherwise.
+        placementTypeCombobox.Initialize(GetType(PlacementType), PlacementType.BurdenDistance)
+        azimuthTypeCombobox.Initialize(GetType(AzimuthType), AzimuthType.PerpendicularToReferenceLine)
+    End Sub
     Private Sub registerDataBindings()
         burdenUnitNumericDisplayTextbox.DataBindings.Add(New Binding(NameOf(burdenUnitNumericDisplayTextbox.BaseValues), Me, NameOf(Burdens), True, DataSourceUpdateMode.OnPropertyChanged))
-        startOffsetDoubleUnitInput3Textbox.DataBindings.Add(New Binding(NameOf(startOffsetDoubleUnitInput3Textbox.DisplayValue), StopeLayoutParameters, NameOf(StopeLayoutParameters.StartOffset), True, DataSourceUpdateMode.OnPropertyChanged))
+        startOffsetDoubleUnitInput3Textbox.DataBindings.Add(New Binding(NameOf(startOffsetDoubleUnitInput3Textbox.BaseValue), StopeLayoutParameters, NameOf(StopeLayoutParameters.StartOffset), True, DataSourceUpdateMode.OnPropertyChanged))
         ' The minimums are set after binding and replace the designer values; the ring limit
         ' minimum drops from the designer's 1 to 0.
         startOffsetDoubleUnitInput3Textbox.MinBaseValue = 0
-        endOffsetDoubleUnitInput3Textbox.DataBindings.Add(New Binding(NameOf(endOffsetDoubleUnitInput3Textbox.DisplayValue), StopeLayoutParameters, NameOf(StopeLayoutParameters.EndOffset), True, DataSourceUpdateMode.OnPropertyChanged))
+        endOffsetDoubleUnitInput3Textbox.DataBindings.Add(New Binding(NameOf(endOffsetDoubleUnitInput3Textbox.BaseValue), StopeLayoutParameters, NameOf(StopeLayoutParameters.EndOffset), True, DataSourceUpdateMode.OnPropertyChanged))
         endOffsetDoubleUnitInput3Textbox.MinBaseValue = 0
 
         ringLimitCheckBox.DataBindings.Add(New Binding(NameOf(ringLimitCheckBox.Checked), StopeLayoutParameters, NameOf(StopeLayoutParameters.RingLimitEnabled), True, DataSourceUpdateMode.OnPropertyChanged))
-        ringLimitDoubleUnitInput.DataBindings.Add(New Binding(NameOf(ringLimitDoubleUnitInput.DisplayValue), StopeLayoutParameters, NameOf(StopeLayoutParameters.RingLimit), True, DataSourceUpdateMode.OnPropertyChanged))
+        ringLimitDoubleUnitInput.DataBindings.Add(New Binding(NameOf(ringLimitDoubleUnitInput.BaseValue), StopeLayoutParameters, NameOf(StopeLayoutParameters.RingLimit), True, DataSourceUpdateMode.OnPropertyChanged))
         ringLimitDoubleUnitInput.MinBaseValue = 0
 
         startDumpTextbox.DataBindings.Add(New Binding(NameOf(startDumpTextbox.Value), StopeLayoutParameters, NameOf(StopeLayoutParameters.StartDump), True, DataSourceUpdateMode.OnPropertyChanged))
         endDumpTextbox.DataBindings.Add(New Binding(NameOf(endDumpTextbox.Value), StopeLayoutParameters, NameOf(StopeLayoutParameters.EndDump), True, DataSourceUpdateMode.OnPropertyChanged))
 
-        startAzimuthAngleTextbox.DataBindings.Add(New Binding(NameOf(startAzimuthAngleTextbox.Value), StopeLayoutParameters, NameOf(StopeLayoutParameters.StartAzimuth), True, DataSourceUpdateMode.OnPropertyChanged))
-        endAzimuthAngleTextbox.DataBindings.Add(New Binding(NameOf(endAzimuthAngleTextbox.Value), StopeLayoutParameters, NameOf(StopeLayoutParameters.EndAzimuth), True, DataSourceUpdateMode.OnPropertyChanged))
+        startAzimuthAngleTextbox.DataBindings.Add(New Binding(NameOf(startAzimuthAngleTextbox.Value), StopeLayoutParameters, NameOf(StopeLayoutParameters.StartAzimuthDegrees), True, DataSourceUpdateMode.OnPropertyChanged))
+        endAzimuthAngleTextbox.DataBindings.Add(New Binding(NameOf(endAzimuthAngleTextbox.Value), StopeLayoutParameters, NameOf(StopeLayoutParameters.EndAzimuthDegrees), True, DataSourceUpdateMode.OnPropertyChanged))
 
         ' The look direction is copied once, not bound, so it changes only through
         ' handleFlipLookCheckboxCheckedChanged and is not cleared in unregisterDataBindings.
@@ -138,7 +144,7 @@ Public Class AddRingParametersControl
     End Sub
 #End Region
 
-    Private Sub handleAzimuthTypeComboboxSelectedValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub handleAzimuthTypeComboboxSelectedValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles azimuthTypeCombobox.SelectedIndexChanged
         azimuthPanel.Visible = DirectCast(azimuthTypeCombobox.SelectedEnumValue, AzimuthType) = AzimuthType.CustomAzimuth
         ' Perpendicular placement is exactly the case where the custom azimuth panel is hidden.
         StopeLayoutParameters.PlaceRingsPerpendicular = Not azimuthPanel.Visible
@@ -151,7 +157,7 @@ Public Class AddRingParametersControl
         updateDumpControls()
         updateAzimuthControls(False)
     End Sub
-    Private Sub handleMaximumRingsCheckboxCheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub handleMaximumRingsCheckboxCheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ringLimitCheckBox.CheckedChanged
         maximumRingsPanel.Visible = ringLimitCheckBox.Checked
     End Sub
     Private Sub handleStopeLayoutParametersPropertyChanged(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
@@ -195,18 +201,20 @@ Public Class AddRingParametersControl
                 azimuthPanel.Visible = False
         End Select
     End Sub
-    Private Sub updateStartDumpFromControl(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub updateStartDumpFromControl(ByVal sender As Object, ByVal e As EventArgs) Handles startDumpTextbox.Validated
         ' The drill rig must already have set AngularConvention to an AngularConverter, since the
         ' designer leaves it as Nothing.
         Dim startDump As Double = DirectCast(startDumpTextbox.AngularConvention, AngularConverter).ConvertRotationRadianToDumpRadian(startDumpTextbox.Value)
         StopeLayoutParameters.StartDump = startDump
     End Sub
-    Private Sub updateEndDumpFromControl(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub updateEndDumpFromControl(ByVal sender As Object, ByVal e As EventArgs) Handles endDumpTextbox.Validated
         Dim endDump As Double = DirectCast(endDumpTextbox.AngularConvention, AngularConverter).ConvertRotationRadianToDumpRadian(endDumpTextbox.Value)
         StopeLayoutParameters.EndDump = endDump
     End Sub
     Private Sub updateDumpControls()
         Dim angularConverter As AngularConverter = CType(startDumpTextbox.AngularConvention, AngularConverter)
+        ' Until a rig is chosen the boxes have no dump convention; choosing one shows the dumps.
+        If angularConverter Is Nothing Then Return
 
         ' This is the inverse of updateStartDumpFromControl and updateEndDumpFromControl: the
         ' parameters store dump radians, and the textboxes show rotation radians.
@@ -215,7 +223,7 @@ Public Class AddRingParametersControl
         Dim rotationEndDump As Double = angularConverter.ConvertDumpRadiansToRotationRadians(StopeLayoutParameters.EndDump)
         endDumpTextbox.Value = rotationEndDump
     End Sub
-    Private Sub handleFlipLookCheckboxCheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub handleFlipLookCheckboxCheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles flipLookCheckBox.CheckedChanged
         ' The displayed azimuths are flipped from the stored values before FlipLookDirection is
         ' written.
         updateAzimuthControls(True)

@@ -12,7 +12,7 @@ Namespace UUBase.Math
         <Fact>
         Public Sub ReferenceLineMeetsRingPlanes()
             Dim path As New PiecewiseLinearPath3({New Point3(0, 0, 0), New Point3(10, 0, 0), New Point3(10, 10, 0)})
-            Near(15, path.intersectionParameter(New Plane3(New Point3(0, 5, 0), Vector3.North)))
+            Near(0.75, path.intersectionParameter(New Plane3(New Point3(0, 5, 0), Vector3.North)))
             Assert.Null(path.intersectionPoint(New Plane3(New Point3(0, 20, 0), Vector3.North)))
             Near(25, Intersections.IntersectionComponentPlanePath(path, New Plane3(New Point3(0, 15, 0), Vector3.North)))
             Near(-3, Intersections.IntersectionComponentPlanePath(path, New Plane3(New Point3(-3, 0, 0), Vector3.East)))

@@ -14,7 +14,7 @@ Namespace UUBase.Math
             Assert.Equal("m", c.BaseUnit) : Assert.Equal("ft", c.TargetUnit)
             c.TargetIndex = LengthConverter.IDX_inch
             Assert.Equal(120.0, c.ConvertFromBase(3.048), 9)
-            Assert.Equal(LengthConverter.IDX_ft, New LengthConverter(1).TargetIndex)
+            Assert.Equal(LengthConverter.IDX_m, New LengthConverter(1).TargetIndex)
             Assert.Throws(Of ArgumentOutOfRangeException)(Sub() c.TargetIndex = 99)
         End Sub
 

@@ -299,18 +299,38 @@ Namespace Common.Math.Geometry
             bw.Flush()
         End Sub
 
-        ''' <summary>Where the path first crosses the plane, as a distance along it; NaN when it does not.</summary>
+        ''' <summary>
+        ''' Where the path first crosses the plane, as its parameter: the share of the path's length
+        ''' from its start (0 its first point, 1 its last), as a ring's place along its reference line
+        ''' is kept; NaN when it does not cross it.
+        ''' </summary>
         Public Function intersectionParameter(plane As Plane3) As Double
             Dim run = 0.0
+            Dim total = length()
             For Each s In Segments
                 Dim len = s.Length
                 Dim a = plane.signedDistanceTo(s.Point)
                 Dim b = plane.signedDistanceTo(s.SecondPoint)
-                If a = 0 Then Return run
-                If (a < 0 AndAlso b >= 0) OrElse (a > 0 AndAlso b <= 0) Then Return run + len * a / (a - b)
+                If a = 0 Then Return run / total
+                If (a < 0 AndAlso b >= 0) OrElse (a > 0 AndAlso b <= 0) Then Return (run + len * a / (a - b)) / total
                 run += len
             Next
             Return Double.NaN
+        End Function
+
+        ''' <summary>The point at the parameter t (the share of the path's length from its start), running on past its ends.</summary>
+        Public Shadows Function getPointAt(t As Double) As Point3
+            Return MyBase.getPointAt(t * length())
+        End Function
+
+        ''' <summary>The segment that the point at the parameter t lies on.</summary>
+        Public Shadows Function getSegmentAt(t As Double) As LineSegment
+            Return MyBase.getSegmentAt(t * length())
+        End Function
+
+        ''' <summary>The parameter (share of the path's length) of the path's point nearest to p.</summary>
+        Public Shadows Function getProjectedComponent(p As Point3) As Double
+            Return getProjectionComponent(p) / length()
         End Function
 
         ''' <summary>Where the path first crosses the plane; Nothing when it does not.</summary>

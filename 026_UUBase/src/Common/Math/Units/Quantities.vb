@@ -8,7 +8,7 @@ Namespace Common.Math.Units
 
         ''' <summary>The units, numbered as the converter's unit table; the later names are other spellings of the same unit.</summary>
         Public Enum Unit
-            Meter = 0
+            Meter = 1
             Meters = Meter
             m = Meter
             Metre = Meter
@@ -19,18 +19,18 @@ Namespace Common.Math.Units
             translate = Meter
             u = Meter
             green_m = Meter
-            Foot = 1
+            Foot = 3
             Feet = Foot
             ft = Foot
             LengthFeet = Foot
             FeetAndInches = Foot
-            Millimeter = 2
+            Millimeter = 0
             Millimeters = Millimeter
             mm = Millimeter
             Millimetre = Millimeter
             Milimeter = Millimeter
             UnitOfMillimeters = Millimeter
-            Inch = 3
+            Inch = 2
             Inches = Inch
             [In] = Inch
             D_INCH = Inch
@@ -52,10 +52,10 @@ Namespace Common.Math.Units
         End Enum
 
         Friend Shared ReadOnly Table As UnitDefinition() = {
-            New UnitDefinition("m", 1.0),
-            New UnitDefinition("ft", 0.3048),
             New UnitDefinition("mm", 0.001),
+            New UnitDefinition("m", 1.0),
             New UnitDefinition("in", 0.0254),
+            New UnitDefinition("ft", 0.3048),
             New UnitDefinition("cm", 0.01),
             New UnitDefinition("ft (US)", 0.3048006096012192),
             New UnitDefinition("dm", 0.1),
@@ -79,10 +79,10 @@ Namespace Common.Math.Units
     Public Class LengthConverter
         Inherits UnitConverter
 
-        Public Const IDX_m As Integer = 0
-        Public Const IDX_ft As Integer = 1
-        Public Const IDX_mm As Integer = 2
-        Public Const IDX_inch As Integer = 3
+        Public Const IDX_mm As Integer = 0
+        Public Const IDX_m As Integer = 1
+        Public Const IDX_inch As Integer = 2
+        Public Const IDX_ft As Integer = 3
 
         ''' <summary>The metric units a length column may default to, by converter index.</summary>
         Public Enum EnumMetricUnit
@@ -98,11 +98,11 @@ Namespace Common.Math.Units
 
 
         Public Sub New()
-            Me.New(0, 1)
+            Me.New(IDX_m, IDX_ft)
         End Sub
 
         Public Sub New(targetIndex As Integer)
-            Me.New(0, targetIndex)
+            Me.New(IDX_m, targetIndex)
         End Sub
 
         Public Sub New(baseIndex As Integer, targetIndex As Integer)
