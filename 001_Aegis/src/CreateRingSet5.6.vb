@@ -283,7 +283,7 @@ Partial Public Class CreateRingSet5
             ' When continuing an existing set, startLoc becomes the furthest existing ring
             ' location. Dicing also carries on from the last ring.
             If currentRingSet.RingEntities.Count > 0 Then
-                startLoc = currentRingSet.RingEntities.Select(Function(r) r.Ring.Location).Max
+                startLoc = currentRingSet.RingEntities.Select(Function(r) r.ReferenceLineParameter).Max
                 dicing = currentRingSet.RingEntities.Last.DrillingParameters.DicingParameter
                 addFirstRing = False
             End If
@@ -349,7 +349,8 @@ Partial Public Class CreateRingSet5
                 dialogueContext.Post(Sub(state) ShowGenerationProgress(percentage), Nothing)
                 count += 1
             Next
-            dialogueContext.Post(Sub(state) ShowGenerationSummary(currentRingSet, successCount, failedCount), Nothing)
+            ' A summary still waiting when the next generation starts is left out: that generation's set replaces this one.
+            dialogueContext.Post(Sub(state) If Not cancellationToken.IsCancellationRequested Then ShowGenerationSummary(currentRingSet, successCount, failedCount), Nothing)
         Catch ex As Exception
             ' The collection-changed handler is reattached on any exception. Only
             ' OperationCanceledException is swallowed; every other exception is rethrown.

@@ -279,6 +279,8 @@ Partial Public Class CreateRingSet5
         InitializeUIElements()
         IntializeForm()
         LoadCacheRingsetParameters2()
+        ' Appended rings continue along the set's own reference line.
+        If ringSet IsNot Nothing Then _referenceLine = ringSet.ReferenceLine
         AddHandler Me.FormClosing, AddressOf CreateRingSet5_FormClosing
         AddHandler okButton.Click, AddressOf OKButton_Click
         AddHandler cancelCreateRingSetButton.Click, AddressOf CancelButton_Click

@@ -167,7 +167,8 @@ Namespace Aegis.MainWindow
                 TestUIThread.Enter()
                 Item(command).RaiseClick()
                 Dim window = Application.OpenForms.OfType(Of Global.Aegis.CreateRingSet5)().Single()
-                Find(Of DevComponents.DotNetBar.Controls.ComboBoxEx)(window, "referenceLineCombobox").SelectedIndex = 0
+                Dim lines = Find(Of DevComponents.DotNetBar.Controls.ComboBoxEx)(window, "referenceLineCombobox")
+                If lines.SelectedIndex < 0 Then lines.SelectedIndex = 0
                 Dim rigs = Find(Of Global.CalteNor.DrillRigComboBox)(window, "DrillRigCombobox")
                 rigs.SelectedIndex = rigs.Drills.FindIndex(Function(d) d IsNot Nothing)
                 setUp(window)
@@ -183,11 +184,12 @@ Namespace Aegis.MainWindow
             End Try
         End Function
 
-        ''' <summary>The window's tab of the ring placement, shown as the user clicks it.</summary>
-        Private Shared Function Placement(window As Form) As Control
-            Find(Of SuperTabControl)(window, "mainTabControl").SelectedTabIndex = 1
+        ''' <summary>A tab of the window (1 ring placement, 2 holes), shown as the user clicks it; its panel.</summary>
+        Private Shared Function Tab(window As Form, index As Integer) As Control
+            Dim tabs = Find(Of SuperTabControl)(window, "mainTabControl")
+            tabs.SelectedTabIndex = index
             Application.DoEvents()
-            Return Find(Of Control)(window, "AddRingParametersControl")
+            Return DirectCast(tabs.Tabs(index), SuperTabItem).AttachedControl
         End Function
 
         Private Shared Function OnStopeOutline(p As Point3) As Boolean
@@ -197,7 +199,7 @@ Namespace Aegis.MainWindow
         <Fact>
         Public Sub RingSetIsMadeAlongTheDriveAtTheBurdenTypedWithHolesToTheStopesOutline()
             Dim window = Generate("createRingSetButton", Sub(w)
-                                                             TypeInto(Find(Of Control)(Placement(w), "burdenUnitNumericDisplayTextbox"), "10")
+                                                             TypeInto(Find(Of Control)(Tab(w, 1), "burdenUnitNumericDisplayTextbox"), "10")
                                                              Find(Of Control)(w, "ringSetNameTextbox").Text = "Stope A"
                                                          End Sub)
             Find(Of Button)(window, "okButton").PerformClick()
@@ -213,6 +215,44 @@ Namespace Aegis.MainWindow
                                                  Assert.NotEmpty(r.Ring.Holes)
                                                  Assert.All(r.Ring.Holes, Sub(h) Assert.True(OnStopeOutline(h.Polyline.LastPoint), h.Polyline.LastPoint.ToString()))
                                              End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub RingLimitAndFanAnglesTypedInTheWindowShapeTheRings()
+            Generate("createRingSetButton", Sub(w)
+                                                Dim placement = Tab(w, 1)
+                                                Find(Of DevComponents.DotNetBar.Controls.CheckBoxX)(placement, "ringLimitCheckBox").Checked = True
+                                                TypeInto(Find(Of Control)(placement, "ringLimitDoubleUnitInput"), "4")
+                                                Dim fan = Tab(w, 2)
+                                                TypeInto(Find(Of Control)(fan, "minAngleDoubleUnitInput3Textbox"), "-30")
+                                                TypeInto(Find(Of Control)(fan, "maxAngleDoubleUnitInput3Textbox"), "30")
+                                            End Sub)
+            Dim ringSet = _settings.ActiveProject.ActiveScenario.ActiveRingSet
+            Assert.Equal(4, ringSet.RingEntities.Count)
+            ' The fan sweeps 30 degrees either side of straight up.
+            Dim holes = ringSet.RingEntities.SelectMany(Function(r) r.Ring.Holes).ToList()
+            Assert.NotEmpty(holes)
+            Assert.All(holes, Sub(h) Assert.InRange((h.Polyline.LastPoint - h.Polyline.FirstPoint).norm().dotProduct(Vector3.Up), System.Math.Cos(System.Math.PI / 6) - 0.000001, 1))
+        End Sub
+
+        <Fact>
+        Public Sub AppendedRingsContinueTheActiveRingSetAlongItsLine()
+            Dim window = Generate("createRingSetButton", Sub(w)
+                                                             Dim placement = Tab(w, 1)
+                                                             TypeInto(Find(Of Control)(placement, "burdenUnitNumericDisplayTextbox"), "10")
+                                                             Find(Of DevComponents.DotNetBar.Controls.CheckBoxX)(placement, "ringLimitCheckBox").Checked = True
+                                                             TypeInto(Find(Of Control)(placement, "ringLimitDoubleUnitInput"), "4")
+                                                             Find(Of Control)(w, "ringSetNameTextbox").Text = "Stope A"
+                                                         End Sub)
+            Find(Of Button)(window, "okButton").PerformClick()
+            Dim ringSet = _settings.ActiveProject.ActiveScenario.ActiveRingSet
+            ' The window opens on the set's line and the last layout (four rings at 10 ft).
+            window = Generate("appendRingsMenuItem", Sub(w) Return)
+            Find(Of Button)(window, "okButton").PerformClick()
+            Assert.Same(ringSet, _settings.ActiveProject.ActiveScenario.RingSets.Single())
+            Assert.Equal(Enumerable.Range(1, 8).Select(Function(i) i.ToString()), ringSet.RingEntities.Select(Function(r) r.Id))
+            Dim along = ringSet.RingEntities.Select(Function(r) r.ReferencePoint.Y).ToList()
+            Assert.All(Enumerable.Range(1, 7), Sub(i) Assert.Equal(3.048, along(i) - along(i - 1), 6))
         End Sub
 
     End Class
