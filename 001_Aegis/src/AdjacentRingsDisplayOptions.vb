@@ -164,7 +164,7 @@ Public Class AdjacentRingsDisplayOptions
         Me.HoleColor = Color.FromArgb(transparencyF, color)
     End Sub
 
-    Private Sub HoleScaleTextbox_Value_Changed()
+    Private Sub HoleScaleTextbox_Value_Changed() Handles HoleScaleTextbox.Validated
         Dim val As Single = Convert.ToSingle(Me.HoleScaleTextbox.Value)
 
         ' This writes the field directly rather than through HoleScale, so the value is not pushed
@@ -175,7 +175,7 @@ Public Class AdjacentRingsDisplayOptions
         End If
     End Sub
 
-    Private Sub RingToleranceTextbox_ValueChanged()
+    Private Sub RingToleranceTextbox_ValueChanged() Handles RingToleranceTextbox.Validated
         Dim val As Double = Me.RingToleranceTextbox.Value
 
         If val <> m_ringTolerance Then

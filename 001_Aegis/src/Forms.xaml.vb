@@ -331,7 +331,7 @@ Partial Public Class Main
         ShowChildForm(createRingsetForm)
     End Sub
 
-    Private Sub CreatePillarRingSet_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub CreatePillarRingSet_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CreatePillarRingSet.Click
         Dim voidMeshList As IEnumerable(Of AegisMesh)
 
         voidMeshList = myu.ActiveProject.GetAllMeshesOfType(AegisMesh.MeshType.Void)
@@ -382,13 +382,13 @@ Partial Public Class Main
         Me.CadViewport.Enabled = True
     End Sub
 
-    Private Sub CreateRingsetByPolygonModeMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub CreateRingsetByPolygonModeMenuItem_Click(sender As Object, e As EventArgs) Handles CreateRingsetByPolygonModeMenuItem.Click
 
         ImportDrillholesByPolygon()
 
     End Sub
 
-    Private Sub CreateRingsetByFileFormatMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub CreateRingsetByFileFormatMenuItem_Click(sender As Object, e As EventArgs) Handles CreateRingsetByFileFormatMenuItem.Click
 
         ImportDrillholesByPolygon()
     End Sub

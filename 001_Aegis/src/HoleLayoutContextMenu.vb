@@ -204,6 +204,17 @@ Partial Public Class HoleLayoutContextMenu
         _AddRingOnTheLeft.BeginGroup = True
         _ReDrillRingItem.BeginGroup = True
         _StratigraphyAnalysisItem.BeginGroup = True
+        ' A ring without a slot takes one of the saved slot patterns, or a new pattern from the editor.
+        If m_ringEntity?.Ring Is Nothing OrElse m_ringEntity.Ring.Slot IsNot Nothing Then Return
+        _AddSlotItem = RingItem(My.Resources.UI_Strings.str_Add_Slot, Nothing)
+        _AddSlotItem.BeginGroup = True
+        For Each pattern In If(ProjectHelperFunctions.LoadAllSlotPatternsWithPreviews(), Enumerable.Empty(Of SlotPattern)())
+            Dim picked = pattern
+            Dim patternItem As New ContextMenuItem(m_cbrControl, pattern.Id) With {.Image = pattern.Thumbnail}
+            AddHandler patternItem.Click, Sub() RaiseEvent AddSlot(Me, New NewSlotHoleLayoutContextEventArgs(contextPoint, picked))
+            _AddSlotItem.SubItems.Add(patternItem)
+        Next
+        _NewOrEditSlotPatternItem = RingItem(My.Resources.UI_Strings.str_Slot_Pattern, Sub() RaiseEvent NewOrEditSlotPattern(Me, New NewSlotHoleLayoutContextEventArgs(contextPoint, Nothing)))
     End Sub
 
     Private Function RingItem(ByVal text As String, ByVal handler As EventHandler) As ContextMenuItem

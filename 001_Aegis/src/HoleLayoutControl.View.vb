@@ -18,6 +18,8 @@ Partial Public Class HoleLayoutControl
     Public Sub New(global_settings As GlobalSettings, parent_form As IParentForm, state_manager As StateManager)
         MyBase.New()
         Name = "RingView"
+        ' A right click on the ring opens its menu.
+        EnableContextMenus = True
         _selectionMode = SelectionType.None
         _allowEdit = True
         _showCharges = True

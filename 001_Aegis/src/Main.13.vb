@@ -407,7 +407,7 @@ Partial Public Class Main
         ' This throws if GlobalSettings or its ActiveProject is Nothing. Changes made while a
         ' different scenario is active, or with no ComboItem selected (such as after Items.Clear),
         ' are ignored.
-        If Me.myGlobalSettings.ActiveProject.ActiveScenario IsNot Me.myScenarioActive OrElse Not (TypeOf Me.ringSetComboBox.SelectedItem Is DevComponents.Editors.ComboItem) Then Exit Sub
+        If Me.myGlobalSettings.ActiveProject.ActiveScenario IsNot Me._activeScenario OrElse Not (TypeOf Me.ringSetComboBox.SelectedItem Is DevComponents.Editors.ComboItem) Then Exit Sub
         Dim actualVal As DevComponents.Editors.ComboItem = DirectCast(ringSetComboBox.SelectedItem, DevComponents.Editors.ComboItem)
 
 

@@ -87,6 +87,9 @@ Partial Class Main
         Me.DefaultView2Button = New DevComponents.DotNetBar.ButtonItem()
         Me.ItemContainer15 = New DevComponents.DotNetBar.ItemContainer()
         Me.createRingSetButton = New DevComponents.DotNetBar.ButtonItem()
+        Me.CreatePillarRingSet = New DevComponents.DotNetBar.ButtonItem()
+        Me.CreateRingsetByFileFormatMenuItem = New DevComponents.DotNetBar.ButtonItem()
+        Me.CreateRingsetByPolygonModeMenuItem = New DevComponents.DotNetBar.ButtonItem()
         Me.ActiveOreComboBox = New DevComponents.DotNetBar.ComboBoxItem()
         Me.RibbonChunk12 = New DevComponents.DotNetBar.RibbonBar()
         Me.ItemContainer7 = New DevComponents.DotNetBar.ItemContainer()
@@ -1083,7 +1086,24 @@ Partial Class Main
         'createRingSetButton
         '
         Me.createRingSetButton.Name = "createRingSetButton"
+        Me.createRingSetButton.SplitButton = True
+        Me.createRingSetButton.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.CreatePillarRingSet, Me.CreateRingsetByFileFormatMenuItem, Me.CreateRingsetByPolygonModeMenuItem})
         Me.createRingSetButton.Text = "New"
+        '
+        'CreatePillarRingSet
+        '
+        Me.CreatePillarRingSet.Name = "CreatePillarRingSet"
+        Me.CreatePillarRingSet.Text = "Pillar Ring Set"
+        '
+        'CreateRingsetByFileFormatMenuItem
+        '
+        Me.CreateRingsetByFileFormatMenuItem.Name = "CreateRingsetByFileFormatMenuItem"
+        Me.CreateRingsetByFileFormatMenuItem.Text = "From Drill-Hole File"
+        '
+        'CreateRingsetByPolygonModeMenuItem
+        '
+        Me.CreateRingsetByPolygonModeMenuItem.Name = "CreateRingsetByPolygonModeMenuItem"
+        Me.CreateRingsetByPolygonModeMenuItem.Text = "From Polygon"
         '
         'ActiveOreComboBox
         '

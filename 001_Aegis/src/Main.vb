@@ -48,6 +48,9 @@ Partial Public Class Main
     Friend WithEvents DefaultView2Button As DevComponents.DotNetBar.ButtonItem
     Friend WithEvents ItemContainer15 As DevComponents.DotNetBar.ItemContainer
     Friend WithEvents createRingSetButton As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents CreatePillarRingSet As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents CreateRingsetByFileFormatMenuItem As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents CreateRingsetByPolygonModeMenuItem As DevComponents.DotNetBar.ButtonItem
     Friend WithEvents ActiveOreComboBox As DevComponents.DotNetBar.ComboBoxItem
     Friend WithEvents RibbonChunk12 As DevComponents.DotNetBar.RibbonBar
     Friend WithEvents ItemContainer7 As DevComponents.DotNetBar.ItemContainer

@@ -201,13 +201,13 @@ Public Class AddRingParametersControl
                 azimuthPanel.Visible = False
         End Select
     End Sub
-    Private Sub updateStartDumpFromControl(ByVal sender As Object, ByVal e As EventArgs) Handles startDumpTextbox.Validated
+    Private Sub updateStartDumpFromControl(ByVal sender As Object, ByVal e As EventArgs)
         ' The drill rig must already have set AngularConvention to an AngularConverter, since the
         ' designer leaves it as Nothing.
         Dim startDump As Double = DirectCast(startDumpTextbox.AngularConvention, AngularConverter).ConvertRotationRadianToDumpRadian(startDumpTextbox.Value)
         StopeLayoutParameters.StartDump = startDump
     End Sub
-    Private Sub updateEndDumpFromControl(ByVal sender As Object, ByVal e As EventArgs) Handles endDumpTextbox.Validated
+    Private Sub updateEndDumpFromControl(ByVal sender As Object, ByVal e As EventArgs)
         Dim endDump As Double = DirectCast(endDumpTextbox.AngularConvention, AngularConverter).ConvertRotationRadianToDumpRadian(endDumpTextbox.Value)
         StopeLayoutParameters.EndDump = endDump
     End Sub

@@ -129,7 +129,7 @@ Namespace Aegis.MainWindow
             tool.RaiseClick()
         End Sub
 
-        Private Shared Iterator Function AllControls(parent As Control) As IEnumerable(Of Control)
+        Friend Shared Iterator Function AllControls(parent As Control) As IEnumerable(Of Control)
             For Each child As Control In parent.Controls
                 Yield child
                 For Each inner In AllControls(child)
@@ -146,7 +146,7 @@ Namespace Aegis.MainWindow
         End Function
 
         ''' <summary>The user clicks into the input, types the text and leaves it.</summary>
-        Private Shared Sub TypeInto(input As Control, text As String)
+        Friend Shared Sub TypeInto(input As Control, text As String)
             Dim box = If(TypeOf input Is TextBoxBase, input, AllControls(input).OfType(Of TextBoxBase)().First())
             GetType(Control).GetMethod("OnGotFocus", Flags).Invoke(box, {EventArgs.Empty})
             box.Text = text
@@ -253,6 +253,27 @@ Namespace Aegis.MainWindow
             Assert.Equal(Enumerable.Range(1, 8).Select(Function(i) i.ToString()), ringSet.RingEntities.Select(Function(r) r.Id))
             Dim along = ringSet.RingEntities.Select(Function(r) r.ReferencePoint.Y).ToList()
             Assert.All(Enumerable.Range(1, 7), Sub(i) Assert.Equal(3.048, along(i) - along(i - 1), 6))
+        End Sub
+
+        <Fact>
+        Public Sub RightClickInTheRingViewOpensTheRingsMenuWhoseAddHoleAddsANamedHole()
+            Dim window = Generate("createRingSetButton", Sub(w)
+                                                             Dim placement = Tab(w, 1)
+                                                             Find(Of DevComponents.DotNetBar.Controls.CheckBoxX)(placement, "ringLimitCheckBox").Checked = True
+                                                             TypeInto(Find(Of Control)(placement, "ringLimitDoubleUnitInput"), "2")
+                                                             Find(Of Control)(w, "ringSetNameTextbox").Text = "Stope A"
+                                                         End Sub)
+            Find(Of Button)(window, "okButton").PerformClick()
+            Item("DisplayRingSectionViewButton").RaiseClick()
+            Dim view = AllControls(_main).OfType(Of Global.Aegis.HoleLayoutControl)().Single()
+            Dim ring = _settings.ActiveProject.ActiveScenario.ActiveRingSet.SelectedRing
+            Dim holes = ring.Ring.Holes.Count
+            ' Clear of the holes, the ring's own menu opens.
+            GetType(Control).GetMethod("OnMouseClick", Flags).Invoke(view, {New MouseEventArgs(MouseButtons.Right, 1, 20, view.Height - 20, 0)})
+            Dim menu = DirectCast(view.GetType().GetProperty("ContextMenuBar1", Flags).GetValue(view), ContextMenuBar).Items.OfType(Of Global.Aegis.HoleLayoutContextMenu)().Single()
+            DirectCast(menu.SubItems.Cast(Of BaseItem)().Single(Function(i) i.Text = "Add Hole"), ButtonItem).RaiseClick()
+            Assert.Equal(holes + 1, ring.Ring.Holes.Count)
+            Assert.Contains(ring.Ring.Holes, Function(h) h.Id = (holes + 1).ToString())
         End Sub
 
     End Class

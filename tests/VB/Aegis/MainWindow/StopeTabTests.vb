@@ -27,12 +27,59 @@ Namespace Aegis.MainWindow
         End Sub
 
         <Fact>
+        Public Sub RingSetPickedInTheRingSetComboBecomesTheActiveRingSet()
+            Using window As New RibbonWindow()
+                Dim other As New Global.Aegis.RingSet("Stope 2", Global.Aegis.RingSet.SourceType.Generated)
+                window.Settings.ActiveProject.ActiveScenario.RingSets.Add(other)
+                Dim ringSets = window.Item(Of ComboBoxItem)("ringSetComboBox")
+                ringSets.SelectedItem = ringSets.Items.Cast(Of DevComponents.Editors.ComboItem)().Single(Function(i) i.Tag Is other)
+                Application.DoEvents()
+                Assert.Same(other, window.Settings.ActiveProject.ActiveScenario.ActiveRingSet)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub CreateRingSetOpensItsWindowWithTheDatabasesDrillRigs()
             Using window As New RibbonWindow()
-                window.Settings.DefaultProject.StopeLayoutParameters = New Global.UUBase.RingGeneration.StopeLayoutParameters() With {.DrillRig = window.Rig}
                 Dim form = window.Click(Of Global.Aegis.CreateRingSet5)("createRingSetButton")
+                ' The rig is picked in the window's list of the database's rigs; the hole parameters take it.
                 Dim rigs = RibbonWindow.Inner(Of Global.CalteNor.DrillRigComboBox)(form)
-                Assert.Contains(rigs.Drills, Function(d) d.UniqueID = window.Rig.UniqueID)
+                rigs.SelectedIndex = rigs.Drills.FindIndex(Function(d) d IsNot Nothing AndAlso d.UniqueID = window.Rig.UniqueID)
+                Assert.Equal(window.Rig.UniqueID, RibbonWindow.Inner(Of Global.Aegis.Views.Controls.HolesParametersControl)(form).Drill.UniqueID)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub AdjacentRingsToleranceAndHoleScaleTypedAreKept()
+            Using window As New RibbonWindow()
+                Dim form = window.Click(Of Global.Aegis.AdjacentRingsDisplayOptions)("AdjacentRingDisplaySettingsMenu")
+                RingSetCreationTests.TypeInto(form.Controls.Find("RingToleranceTextbox", True).Single(), "0.5")
+                RingSetCreationTests.TypeInto(form.Controls.Find("HoleScaleTextbox", True).Single(), "3")
+                DirectCast(form.Controls.Find("OkButton", True).Single(), Button).PerformClick()
+                Assert.Equal(0.5, window.Settings.Theme.AdjacentRingSettings.AdjacentRingTolerance)
+                Assert.Equal(3.0F, window.Settings.Theme.AdjacentRingSettings.AdjacentRingsHoleStyle.Thickness)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub PillarAndDrillHoleFileRingSetsOpenTheirWindowsFromTheNewRingSetMenu()
+            Using window As New RibbonWindow()
+                Assert.NotNull(window.Click(Of Global.Aegis.CreateRingSet5)("CreatePillarRingSet"))
+                ' The drill-hole file is asked for in a dialog, closed here as soon as it shows.
+                Dim asked As Form = Nothing
+                Dim answer As EventHandler = Sub(sender, e)
+                                                 For Each dialog In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+                                                     asked = dialog
+                                                     dialog.Close()
+                                                 Next
+                                             End Sub
+                AddHandler Application.Idle, answer
+                Try
+                    window.Item(Of ButtonItem)("CreateRingsetByFileFormatMenuItem").RaiseClick()
+                Finally
+                    RemoveHandler Application.Idle, answer
+                End Try
+                Assert.NotNull(asked)
             End Using
         End Sub
 
