@@ -56,7 +56,12 @@ Namespace Aegis.MainWindow
 
         ''' <summary>A command of the ribbon: its application menu, quick access bar or a tab's bars.</summary>
         Public Function Item(Of T As BaseItem)(name As String) As T
-            Dim ribbon = DirectCast(Main.Controls.Find("Ribbon1", False).Single(), RibbonControl)
+            Return ItemOf(Of T)(Main, name)
+        End Function
+
+        ''' <summary>A command of the main window's ribbon.</summary>
+        Public Shared Function ItemOf(Of T As BaseItem)(main As Form, name As String) As T
+            Dim ribbon = DirectCast(main.Controls.Find("Ribbon1", False).Single(), RibbonControl)
             Dim found = MainWindowTests.Find(ribbon.Items, name)
             For Each ribbonTab In ribbon.Items.OfType(Of RibbonTabItem)()
                 If found Is Nothing Then found = MainWindowTests.Find(ribbonTab.Panel.Controls.OfType(Of RibbonBar)().SelectMany(Function(b) b.Items.Cast(Of BaseItem)()), name)
@@ -82,10 +87,15 @@ Namespace Aegis.MainWindow
         End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot Main).ToList()
+            Close(Main)
+        End Sub
+
+        ''' <summary>Closes the windows the main window opened, then the main window.</summary>
+        Public Shared Sub Close(main As Form)
+            For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot main).ToList()
                 f.Close()
             Next
-            Main.Dispose()
+            main.Dispose()
         End Sub
 
     End Class

@@ -69,10 +69,7 @@ Namespace Aegis.MainWindow
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot _main).ToList()
-                f.Close()
-            Next
-            _main.Dispose()
+            RibbonWindow.Close(_main)
             IO.Directory.Delete(_folder, True)
         End Sub
 
@@ -83,12 +80,7 @@ Namespace Aegis.MainWindow
         End Function
 
         Private Function Item(name As String) As ButtonItem
-            Dim ribbon = DirectCast(_main.Controls.Find("Ribbon1", False).Single(), RibbonControl)
-            Dim found = MainWindowTests.Find(ribbon.Items, name)
-            For Each ribbonTab In ribbon.Items.OfType(Of RibbonTabItem)()
-                If found Is Nothing Then found = MainWindowTests.Find(ribbonTab.Panel.Controls.OfType(Of RibbonBar)().SelectMany(Function(b) b.Items.Cast(Of BaseItem)()), name)
-            Next
-            Return DirectCast(found, ButtonItem)
+            Return RibbonWindow.ItemOf(Of ButtonItem)(_main, name)
         End Function
 
         Private Shared Function Find(Of T As Control)(parent As Control, name As String) As T
@@ -117,7 +109,7 @@ Namespace Aegis.MainWindow
         ''' <summary>The user begins the ribbon's wireframe tool, clicks the wireframe in the 3-D view clear of the other one, and ends the tool.</summary>
         Private Sub Pick(tool As ButtonItem, mesh As Global.Aegis.AegisMesh, other As Global.Aegis.AegisMesh)
             tool.RaiseClick()
-            Dim scene = AllControls(_main).OfType(Of devDept.Eyeshot.Design)().Single()
+            Dim scene = RibbonWindow.Inner(Of devDept.Eyeshot.Design)(_main)
             Dim target = ScreenBox(scene, mesh), avoid = ScreenBox(scene, other)
             ' The view picks the smallest wireframe under the cursor: the middle unless a point clear of the other lies inside.
             Dim at As New PointF(target.Left + target.Width / 2, target.Top + target.Height / 2)
@@ -129,15 +121,6 @@ Namespace Aegis.MainWindow
             tool.RaiseClick()
         End Sub
 
-        Friend Shared Iterator Function AllControls(parent As Control) As IEnumerable(Of Control)
-            For Each child As Control In parent.Controls
-                Yield child
-                For Each inner In AllControls(child)
-                    Yield inner
-                Next
-            Next
-        End Function
-
         Private Shared Function ScreenBox(scene As devDept.Eyeshot.Workspace, mesh As Global.Aegis.AegisMesh) As RectangleF
             Dim b = mesh.BoundingBox
             Dim corners = From x In {b.Item1.X, b.Item2.X} From y In {b.Item1.Y, b.Item2.Y} From z In {b.Item1.Z, b.Item2.Z}
@@ -147,7 +130,7 @@ Namespace Aegis.MainWindow
 
         ''' <summary>The user clicks into the input, types the text and leaves it.</summary>
         Friend Shared Sub TypeInto(input As Control, text As String)
-            Dim box = If(TypeOf input Is TextBoxBase, input, AllControls(input).OfType(Of TextBoxBase)().First())
+            Dim box = If(TypeOf input Is TextBoxBase, input, RibbonWindow.Inner(Of TextBoxBase)(input))
             GetType(Control).GetMethod("OnGotFocus", Flags).Invoke(box, {EventArgs.Empty})
             box.Text = text
             For Each c In {box, input}.Distinct()
@@ -265,7 +248,7 @@ Namespace Aegis.MainWindow
                                                          End Sub)
             Find(Of Button)(window, "okButton").PerformClick()
             Item("DisplayRingSectionViewButton").RaiseClick()
-            Dim view = AllControls(_main).OfType(Of Global.Aegis.HoleLayoutControl)().Single()
+            Dim view = RibbonWindow.Inner(Of Global.Aegis.HoleLayoutControl)(_main)
             Dim ring = _settings.ActiveProject.ActiveScenario.ActiveRingSet.SelectedRing
             Dim holes = ring.Ring.Holes.Count
             ' Clear of the holes, the ring's own menu opens.
