@@ -507,47 +507,49 @@ Partial Public Class CreateRingSet5
             okButton.Enabled = True
         End If
 
-        If ringSet.Drill IsNot Nothing Then
-            If ringSet.Drill.AvailableHoleDiameters.Count = 0 Then
-                PostNotification(String.Format(My.Resources.UI_Strings.str_Error_The_selected_drill_doesn_have, ringSet.Drill.ID), Color.Red)
-                errorCount += 1
+        SyncLock _global
+            If ringSet.Drill IsNot Nothing Then
+                If ringSet.Drill.AvailableHoleDiameters.Count = 0 Then
+                    PostNotification(String.Format(My.Resources.UI_Strings.str_Error_The_selected_drill_doesn_have, ringSet.Drill.ID), Color.Red)
+                    errorCount += 1
+                End If
+                If ringSet.Drill.MaximumHoleLength < 10.0R Then
+                    Dim lengthConverter As New LengthConverter(Length.Unit.Meter, Length.Unit.Foot)
+                    Dim metric As Boolean = _global.ActiveProject.Metric
+                    Dim maxLength As Double = If(metric, ringSet.Drill.MaximumHoleLength, lengthConverter.ConvertFromBase(ringSet.Drill.MaximumHoleLength))
+                    PostNotification(String.Format(My.Resources.UI_Strings.str_Warning_The_selected_drill_has, ringSet.Drill.ID, New UUBase.Common.Math.Rounding().Round(maxLength),
+                                                   If(metric, lengthConverter.BaseUnit, lengthConverter.TargetUnit)), Color.Blue)
+                End If
             End If
-            If ringSet.Drill.MaximumHoleLength < 10.0R Then
-                Dim lengthConverter As New LengthConverter(Length.Unit.Meter, Length.Unit.Foot)
+
+            If ringSet.RingEntities.Count = 0 Then
+                PostNotification(String.Format(My.Resources.UI_Strings.str_Error_No_rings_generated_Errors, errorCount.ToString()), Color.Red)
+            Else
+                PostNotification(My.Resources.UI_Strings.str_Ring_generation_complete & vbCrLf &
+                                 String.Format(My.Resources.UI_Strings.str_Ring_generation_complete_amount_rings, generatedCount.ToString()), Color.Black)
+                If errorCount > 0 Then PostNotification(String.Format(My.Resources.UI_Strings.str_Errors, errorCount.ToString()), Color.Red)
+
                 Dim metric As Boolean = _global.ActiveProject.Metric
-                Dim maxLength As Double = If(metric, ringSet.Drill.MaximumHoleLength, lengthConverter.ConvertFromBase(ringSet.Drill.MaximumHoleLength))
-                PostNotification(String.Format(My.Resources.UI_Strings.str_Warning_The_selected_drill_has, ringSet.Drill.ID, New UUBase.Common.Math.Rounding().Round(maxLength),
-                                               If(metric, lengthConverter.BaseUnit, lengthConverter.TargetUnit)), Color.Blue)
+                Dim diameterConverter As New LengthConverter(Length.Unit.Millimeter, Length.Unit.Inch)
+                For Each entity As RingEntity In ringSet.RingEntities
+                    If entity.Ring Is Nothing Then Continue For
+                    If entity.Ring.GetHolesWithNoCharge().Count > 0 Then
+                        PostNotification(String.Format(My.Resources.UI_Strings.str_Warning_ring_contains_empty_holes, entity.Id), Color.Blue)
+                    End If
+                    If entity.Ring.GetHolesWithMissingPrimers().Count > 0 Then
+                        PostNotification(String.Format(My.Resources.UI_Strings.str_Warning_ring_contains_charged_holes, entity.Id), Color.Blue)
+                    End If
+                    ' Holes under 25 mm across (radius in metres).
+                    If entity.Ring.Holes.Any(Function(hole) hole.Radius * 2000.0R < 25.0R) Then
+                        PostNotification(String.Format(My.Resources.UI_Strings.str_Warning_ring_contains_holes_with, entity.Id,
+                                                       If(metric, 25.0R, diameterConverter.ConvertFromBase(25.0R)),
+                                                       If(metric, diameterConverter.BaseUnit, diameterConverter.TargetUnit)), Color.Blue)
+                    End If
+                Next
+                PostNotification(String.Format(My.Resources.UI_Strings.str_holes1, ringSet.HoleCount.ToString(), DistanceDisplayString(ringSet.LengthDrilled)), Color.Black)
+                PostNotification(String.Format(My.Resources.UI_Strings.str_charges1, ringSet.ChargeCount.ToString(), _WeightDisplayString(ringSet.MassOfExplosives)), Color.Black)
             End If
-        End If
-
-        If ringSet.RingEntities.Count = 0 Then
-            PostNotification(String.Format(My.Resources.UI_Strings.str_Error_No_rings_generated_Errors, errorCount.ToString()), Color.Red)
-        Else
-            PostNotification(My.Resources.UI_Strings.str_Ring_generation_complete & vbCrLf &
-                             String.Format(My.Resources.UI_Strings.str_Ring_generation_complete_amount_rings, generatedCount.ToString()), Color.Black)
-            If errorCount > 0 Then PostNotification(String.Format(My.Resources.UI_Strings.str_Errors, errorCount.ToString()), Color.Red)
-
-            Dim metric As Boolean = _global.ActiveProject.Metric
-            Dim diameterConverter As New LengthConverter(Length.Unit.Millimeter, Length.Unit.Inch)
-            For Each entity As RingEntity In ringSet.RingEntities
-                If entity.Ring Is Nothing Then Continue For
-                If entity.Ring.GetHolesWithNoCharge().Count > 0 Then
-                    PostNotification(String.Format(My.Resources.UI_Strings.str_Warning_ring_contains_empty_holes, entity.Id), Color.Blue)
-                End If
-                If entity.Ring.GetHolesWithMissingPrimers().Count > 0 Then
-                    PostNotification(String.Format(My.Resources.UI_Strings.str_Warning_ring_contains_charged_holes, entity.Id), Color.Blue)
-                End If
-                ' Holes under 25 mm across (radius in metres).
-                If entity.Ring.Holes.Any(Function(hole) hole.Radius * 2000.0R < 25.0R) Then
-                    PostNotification(String.Format(My.Resources.UI_Strings.str_Warning_ring_contains_holes_with, entity.Id,
-                                                   If(metric, 25.0R, diameterConverter.ConvertFromBase(25.0R)),
-                                                   If(metric, diameterConverter.BaseUnit, diameterConverter.TargetUnit)), Color.Blue)
-                End If
-            Next
-            PostNotification(String.Format(My.Resources.UI_Strings.str_holes1, ringSet.HoleCount.ToString(), DistanceDisplayString(ringSet.LengthDrilled)), Color.Black)
-            PostNotification(String.Format(My.Resources.UI_Strings.str_charges1, ringSet.ChargeCount.ToString(), _WeightDisplayString(ringSet.MassOfExplosives)), Color.Black)
-        End If
+        End SyncLock
     End Sub
 
     ''' <summary>The ring chosen in the generated set is remembered for the next generation.</summary>
