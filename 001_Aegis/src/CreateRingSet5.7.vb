@@ -12,7 +12,6 @@ Partial Public Class CreateRingSet5
     Inherits ChildFormSuperClass
     Implements INotifyPropertyChanged
 
-    Private selectedPath As AegisPath
     Private lastGenThread As Thread
     Private wasRingOffsMoDe As Boolean
     Private useImpUnits As Boolean
@@ -128,9 +127,9 @@ Partial Public Class CreateRingSet5
         Dim az As Double = par.StartAzimuth * (1 - ParameterIncrement) + par.EndAzimuth * ParameterIncrement
 
         If par.PlaceRingsPerpendicular Then
-            ' The azimuth is taken from the path segment and replaces the interpolated one. CType
-            ' throws if the segment at Location is not a Line.
-            az = CType(selectedPath.getSegmentAt(Location), Line).Direction.azimuth()
+            ' The azimuth is taken from the reference line's segment and replaces the interpolated
+            ' one. CType throws if the segment at Location is not a Line.
+            az = CType(_referenceLine.getSegmentAt(Location), Line).Direction.azimuth()
         End If
 
         ' The flip here applies only to the perpendicular azimuth. The interpolated azimuth is
@@ -475,15 +474,39 @@ Partial Public Class CreateRingSet5
     End Sub
 
     ''' <summary>
-    ''' The generation finished: the drill's limits and each ring's empty, unprimed or small holes
-    ''' are reported, with the counts, lengths and masses; the generated set replaces the previewed
-    ''' one in the active scenario and becomes its active ring set, with the ring chosen before
-    ''' (else the middle one) selected.
+    ''' The generation finished: the generated set replaces the previewed one in the active scenario
+    ''' and becomes its active ring set, with the ring chosen before (else the middle one) selected;
+    ''' then the drill's limits and each ring's empty, unprimed or small holes are reported, with the
+    ''' counts, lengths and masses.
     ''' </summary>
     Private Sub ShowGenerationSummary(ByVal ringSet As RingSet, ByVal generatedCount As Integer, ByVal errorCount As Integer)
         ' A summary posted just before the window closed must not put the set back into the scenario.
         If IsDisposed Then Return
         RestoreTitle()
+        SyncLock _global
+            ' The generated set takes the previewed set's place in the active scenario.
+            Dim scenario As Scenario = _global.ActiveProject.ActiveScenario
+            If _ringSet IsNot Nothing AndAlso _ringSet IsNot ringSet AndAlso scenario.RingSets.Contains(_ringSet) Then
+                scenario.RingSets.Remove(_ringSet)
+            End If
+            _ringSet = ringSet
+            ringSet.Visible = True
+            If Not scenario.RingSets.Contains(ringSet) Then scenario.RingSets.Add(ringSet)
+            scenario.ActiveRingSet = ringSet
+            If ringSet.RingEntities.Count > 0 Then ringSet.AttachRingEntitiesCollectionChangedHandler()
+        End SyncLock
+
+        If ringSet.RingEntities.Count > 0 Then
+            ' An unset or stale index falls back to the middle ring.
+            If _currentRingIndex < 0 OrElse _currentRingIndex >= ringSet.RingEntities.Count Then
+                _currentRingIndex = ringSet.RingEntities.Count \ 2
+            End If
+            ringSet.SelectedRing = ringSet.RingEntities(_currentRingIndex)
+            RemoveHandler ringSet.PropertyChanged, AddressOf _ringSet_PropertyChanged
+            AddHandler ringSet.PropertyChanged, AddressOf _ringSet_PropertyChanged
+            okButton.Enabled = True
+        End If
+
         SyncLock _global
             If ringSet.Drill IsNot Nothing Then
                 If ringSet.Drill.AvailableHoleDiameters.Count = 0 Then
@@ -525,30 +548,8 @@ Partial Public Class CreateRingSet5
                 Next
                 PostNotification(String.Format(My.Resources.UI_Strings.str_holes1, ringSet.HoleCount.ToString(), DistanceDisplayString(ringSet.LengthDrilled)), Color.Black)
                 PostNotification(String.Format(My.Resources.UI_Strings.str_charges1, ringSet.ChargeCount.ToString(), _WeightDisplayString(ringSet.MassOfExplosives)), Color.Black)
-                ringSet.AttachRingEntitiesCollectionChangedHandler()
             End If
-
-            ' The generated set takes the previewed set's place in the active scenario.
-            Dim scenario As Scenario = _global.ActiveProject.ActiveScenario
-            If _ringSet IsNot Nothing AndAlso _ringSet IsNot ringSet AndAlso scenario.RingSets.Contains(_ringSet) Then
-                scenario.RingSets.Remove(_ringSet)
-            End If
-            _ringSet = ringSet
-            ringSet.Visible = True
-            If Not scenario.RingSets.Contains(ringSet) Then scenario.RingSets.Add(ringSet)
-            scenario.ActiveRingSet = ringSet
         End SyncLock
-
-        If ringSet.RingEntities.Count > 0 Then
-            ' An unset or stale index falls back to the middle ring.
-            If _currentRingIndex < 0 OrElse _currentRingIndex >= ringSet.RingEntities.Count Then
-                _currentRingIndex = ringSet.RingEntities.Count \ 2
-            End If
-            ringSet.SelectedRing = ringSet.RingEntities(_currentRingIndex)
-            RemoveHandler ringSet.PropertyChanged, AddressOf _ringSet_PropertyChanged
-            AddHandler ringSet.PropertyChanged, AddressOf _ringSet_PropertyChanged
-            okButton.Enabled = True
-        End If
     End Sub
 
     ''' <summary>The ring chosen in the generated set is remembered for the next generation.</summary>
