@@ -3,7 +3,6 @@ Imports System.ComponentModel
 Imports DevComponents.DotNetBar
 Imports UU_CAD
 Imports UUBase.Common.Math
-Imports UUBase.Common.Math.Units
 Imports calmeZo.Utilities.Helpers
 
 Public Class VoxelizeMeshForm
@@ -58,7 +57,7 @@ Public Class VoxelizeMeshForm
 
     Private Sub defineUnitInputs()
         ' The edge is shown in metres, or in feet in an imperial project.
-        ControlExtensions.Initialize(dui_voxel_edge_length, New LengthConverter(Length.Unit.m, Length.Unit.ft), Length.Unit.m, Length.Unit.ft, _global.ActiveProject.Metric, 3) '' DANGER Cannot be larger than 3!!!!
+        ControlExtensions.Initialize(dui_voxel_edge_length, New UUBase.Common.Math.Units.LengthConverter(1), 1, 3, _global.ActiveProject.Metric, 3) '' DANGER Cannot be larger than 3!!!!
         ' Raises the designer's minimum of 0.0, so a zero edge length is not accepted.
         dui_voxel_edge_length.MinBaseValue = 0.001
         ii_relax_iterations.MinValue = 0
