@@ -52,10 +52,10 @@ Partial Public Class BreakStepControl
 		If Not HoleDiameterValidationObject.isValid(value, Me.Controller.GetDatabaseExplosive()) Then
 			severity = Message.MessageType.Error
 			' The critical diameter is formatted through the hole-diameter input, so the
-			' message uses that input's units.
+			' message uses that input's units; with no explosive picked there is none.
 			errorText = HoleDiameterValidationObject.getErrorMessage(value, _
 																	 Me.Controller.GetDatabaseExplosive(), _
-																	 Me.Controller.GetDatabaseExplosive().CriticalDiameter.FormatDecimalWithUnits(dui_hole_diameter, " "c, True, False))
+																	 Me.Controller.GetDatabaseExplosive()?.CriticalDiameter.FormatDecimalWithUnits(dui_hole_diameter, " "c, True, False))
 		End If
 
 		Return New Message(errorText, severity)

@@ -119,7 +119,8 @@ Public Class CreateFieldForm2
         cachedHolmbergCoefficents = New List(Of HolmbergCoefficents)
 
         Dim saved As String = Nothing
-        If _global.StringMap.TryGetValue(resolutionKey, saved) Then Resolution = Double.Parse(saved, CultureInfo.InvariantCulture)
+        ' On first use a resolution of 1, as the other analysis windows start.
+        Resolution = If(_global.StringMap.TryGetValue(resolutionKey, saved), Double.Parse(saved, CultureInfo.InvariantCulture), 1.0R)
         If _global.StringMap.TryGetValue(computeMarginKey, saved) Then ComputeMargin = Double.Parse(saved, CultureInfo.InvariantCulture)
         If _global.StringMap.TryGetValue(a1Key, saved) Then A1 = Double.Parse(saved, CultureInfo.InvariantCulture)
         If _global.StringMap.TryGetValue(a2Key, saved) Then A2 = Double.Parse(saved, CultureInfo.InvariantCulture)

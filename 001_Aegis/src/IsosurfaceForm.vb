@@ -105,8 +105,9 @@ Public Class IsosurfaceForm
 
     ''' <summary>
     ''' The iso-distance, resolution and colour the window had when last closed with OK (kept in
-    ''' the settings' string map under the window's name); the colour of the blast's break mesh
-    ''' when none was kept.
+    ''' the settings' string map under the window's name); on first use a distance of 2 and a
+    ''' resolution of 1, as the rings' isosurface window starts, and the colour of the blast's break
+    ''' mesh.
     ''' </summary>
     Private Sub InitializeProperties(form As Form, blast As Blast)
         _isoDistancePropertyName = form.Name & "." & ISO_DISTANCE_PROPERTY_IDENTIFIER
@@ -117,12 +118,8 @@ Public Class IsosurfaceForm
 
         Dim stored As String = Nothing
         Dim number As Double
-        If _global.StringMap.TryGetValue(_isoDistancePropertyName, stored) AndAlso Double.TryParse(stored, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, number) Then
-            IsoDistance = number
-        End If
-        If _global.StringMap.TryGetValue(_resolutionPropertyName, stored) AndAlso Double.TryParse(stored, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, number) Then
-            Resolution = number
-        End If
+        IsoDistance = If(_global.StringMap.TryGetValue(_isoDistancePropertyName, stored) AndAlso Double.TryParse(stored, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, number), number, 2.0R)
+        Resolution = If(_global.StringMap.TryGetValue(_resolutionPropertyName, stored) AndAlso Double.TryParse(stored, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, number), number, 1.0R)
         Dim r, g, b As Byte
         If _global.StringMap.TryGetValue(_colorRPropertyName, stored) AndAlso Byte.TryParse(stored, r) AndAlso
            _global.StringMap.TryGetValue(_colorGPropertyName, stored) AndAlso Byte.TryParse(stored, g) AndAlso

@@ -262,6 +262,10 @@ Public Class MeshFieldForm2
     ''' </summary>
     Private Shared Sub AttachBlast(form As MeshFieldForm2, blast As Blast)
         If form._invalidMeshes Is Nothing Then form._invalidMeshes = New List(Of AegisMesh)
+        ' The designer leaves the boxes without the rounding their Validated handlers compare with.
+        form.isoValueUnitNumericDisplayTextbox.RoundingProvider = New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.Nearest, 0.01)
+        form.volumeUnitNumericDisplayTextbox.RoundingProvider = New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.Nearest, 0.1)
+        form.tonnageUnitNumericDisplayTextbox.RoundingProvider = New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.Nearest, 0.1)
         form._volume = Double.NaN
         form._tonnage = Double.NaN
         form._isoValue = Double.NaN

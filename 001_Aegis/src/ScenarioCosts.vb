@@ -76,11 +76,25 @@ Public Class ScenarioCosts
         End Set
     End Property
 
+    Private _comments As String = String.Empty
+    ''' <summary>The user's notes on the costs (the scenario costs window's comments box), kept with them.</summary>
+    Public Property Comments As String
+        Get
+            Return _comments
+        End Get
+        Set(value As String)
+            If value = _comments Then Return
+            _comments = value
+            OnPropertyChanged(NameOf(Comments))
+        End Set
+    End Property
+
     ''' <summary>Drops the built items; the next request builds them from the scenario again.</summary>
     Public Sub Invalidate()
         _costs = Nothing
         OnPropertyChanged(NameOf(AllCosts))
         OnPropertyChanged(NameOf(NumberOfRulesMissing))
+        OnPropertyChanged(NameOf(CostItemsUsed))
         OnPropertyChanged(NameOf(CostItemsNotUsed))
     End Sub
 
@@ -104,15 +118,20 @@ Public Class ScenarioCosts
         End Get
     End Property
 
-    ''' <summary>The model's rules that price nothing in the scenario.</summary>
-    Public ReadOnly Property CostItemsNotUsed As List(Of CostRule)
+    ''' <summary>The model's rules that price something in the scenario (a set: the costs window shows its count).</summary>
+    Public ReadOnly Property CostItemsUsed As HashSet(Of CostRule)
         Get
-            Dim result As New List(Of CostRule)
+            Return New HashSet(Of CostRule)(AllCosts.Where(Function(c) c.CostRule IsNot Nothing).Select(Function(c) c.CostRule))
+        End Get
+    End Property
+
+    ''' <summary>The model's rules that price nothing in the scenario.</summary>
+    Public ReadOnly Property CostItemsNotUsed As HashSet(Of CostRule)
+        Get
+            Dim result As New HashSet(Of CostRule)
             If _appliedCostModel Is Nothing Then Return result
-            Dim used As New HashSet(Of CostRule)(AllCosts.Where(Function(c) c.CostRule IsNot Nothing).Select(Function(c) c.CostRule))
-            For Each rule As CostRule In _appliedCostModel.CostRules
-                If Not used.Contains(rule) Then result.Add(rule)
-            Next
+            result.UnionWith(_appliedCostModel.CostRules)
+            result.ExceptWith(CostItemsUsed)
             Return result
         End Get
     End Property
@@ -303,6 +322,7 @@ Public Class ScenarioCosts
         Dim writer As New BinaryWriter(outputStream)
         writer.Write(CURRENT_FILE_VERSION)
         writer.Write(_cacheCosts)
+        writer.Write(If(_comments, String.Empty))
         writer.Write(_appliedCostModel IsNot Nothing)
         writer.Flush()
         If _appliedCostModel IsNot Nothing Then _appliedCostModel.Write(outputStream, saveAsReleaseVersion)
@@ -313,6 +333,7 @@ Public Class ScenarioCosts
         Dim version_id As Integer = reader.ReadInt32()
         VersionHelpers.CheckVersion(CURRENT_FILE_VERSION, version_id, Me.GetType().Name)
         _cacheCosts = reader.ReadBoolean()
+        _comments = reader.ReadString()
         If reader.ReadBoolean() Then
             AppliedCostModel = New CostModel(inputStream)
         Else

@@ -61,7 +61,7 @@ Public Class ScenarioCostsForm
     Me.lbl_costs_used.DataBindings.Add(New System.Windows.Forms.Binding("Text", myScenario.CostsApplied, "CostItemsUsed.Count", True, DataSourceUpdateMode.OnPropertyChanged))
     Me.lbl_costs_unused.DataBindings.Add(New System.Windows.Forms.Binding("Text", myScenario.CostsApplied, "CostItemsNotUsed.Count", True, DataSourceUpdateMode.OnPropertyChanged))
     Me.lbl_items_without_costs.DataBindings.Add(New System.Windows.Forms.Binding("Text", myScenario.CostsApplied, "NumberOfRulesMissing", True, DataSourceUpdateMode.OnPropertyChanged))
-    Me.lbl_scenario_name.DataBindings.Add(New System.Windows.Forms.Binding("Text", myScenario, "Name", True, DataSourceUpdateMode.OnPropertyChanged))
+    Me.lbl_scenario_name.DataBindings.Add(New System.Windows.Forms.Binding("Text", myScenario, NameOf(Scenario.ID), True, DataSourceUpdateMode.OnPropertyChanged))
 
     Me.lbl_cost_model_name.DataBindings.Add(New System.Windows.Forms.Binding("Text", myScenario.CostsApplied.AppliedCostModel, "Name", True, DataSourceUpdateMode.OnPropertyChanged))
     ' Comments are written back when the text box validates, not on every keystroke. The read-only

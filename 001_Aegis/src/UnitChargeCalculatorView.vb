@@ -68,9 +68,10 @@ Partial Public Class UnitChargeCalculatorView
         ' without error. Windows Forms throws an ArgumentException when two bindings in one
         ' collection target the same property.
         Me.DataBindings.Clear()
-        ' The panel's own display-unit setting follows the controller. Formatting is off here
-        ' because the value is passed through as is, while the numeric inputs below have it on.
-        Me.DataBindings.Add(New Binding(My.Resources._DisplayBaseUnits, _global.ActiveProject, Project.METRIC_PROPERTY_IDENTIFIER, False, DataSourceUpdateMode.OnPropertyChanged))
+        ' The panel's display units follow the project's metric setting (its DisplayBaseUnits is
+        ' worked out from that flag and can't be set). Formatting is off here because the value is
+        ' passed through as is, while the numeric inputs below have it on.
+        Me.DataBindings.Add(New Binding(PI_IS_PROJECT_METRIC, _global.ActiveProject, Project.METRIC_PROPERTY_IDENTIFIER, False, DataSourceUpdateMode.OnPropertyChanged))
 
 
         dui_hole_diameter.DataBindings.Clear()

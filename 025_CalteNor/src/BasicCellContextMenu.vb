@@ -34,6 +34,19 @@ Public Class BasicCellContextMenu
     Public Event ClearPressed(ByVal sender As Object, ByVal e As EventArgs)
     Public Event PastePressed(ByVal sender As Object, ByVal e As EventArgs)
 
+    ''' <summary>The menu's copy, cut, paste and clear items, each raising its event.</summary>
+    Public Sub New()
+        _cellCopy = New ButtonItem("cellCopy", My.Resources.Strings.str_Copy)
+        _cellCut = New ButtonItem("cellCut", My.Resources.Strings.str_Cut)
+        _cellPaste = New ButtonItem("cellPaste", My.Resources.Strings.str_Paste)
+        _cellClear = New ButtonItem("cellClear", My.Resources.Strings.str_Clear)
+        AddHandler _cellCopy.Click, AddressOf OnCopyClick
+        AddHandler _cellCut.Click, AddressOf OnCutClick
+        AddHandler _cellPaste.Click, AddressOf OnPasteClick
+        AddHandler _cellClear.Click, AddressOf OnClearClick
+        SubItems.AddRange(New BaseItem() {_cellCopy, _cellCut, _cellPaste, _cellClear})
+    End Sub
+
     Public Overrides Sub Popup(ByVal p As System.Drawing.Point, ByVal grid_panel As DevComponents.DotNetBar.SuperGrid.GridPanel)
         ' When grid_panel is Nothing the menu is not shown and the buttons keep their previous
         ' enabled state.

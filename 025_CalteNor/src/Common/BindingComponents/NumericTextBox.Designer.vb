@@ -19,6 +19,8 @@ Partial Class NumericTextBox
 
         'This call is required by the Component Designer.
         InitializeComponent()
+        ' Validating reads this handler; a box its host's designer gives none takes numbers.
+        ValidatingEventHandler = New DoubleValidatingEventHandler()
 
     End Sub
 

@@ -57,13 +57,26 @@ Namespace Aegis.Analysis
             Throw New ArgumentException("No node at " & p.ToString())
         End Function
 
-        ''' <summary>The break cavity computed and accepted, as Main's Blast_IsosurfaceActiveButton opens it.</summary>
+        ''' <summary>A value typed into the window's box and the box left (its Validated handler run).</summary>
+        Friend Shared Sub Type(form As Form, box As String, value As Double, validated As String)
+            DirectCast(form.Controls.Find(box, True).Single(), Global.CalteNor.Common.BindingComponents.UnitNumericDisplayTextbox).Value = value
+            Click(form, validated)
+        End Sub
+
+        ''' <summary>
+        ''' The break cavity as Main's Blast_IsosurfaceActiveButton opens it on fresh settings: computed first at the
+        ''' window's starting distance (2 m) and resolution (1 m), then at a distance of 1 m and a resolution of 0.25 m
+        ''' typed in, and accepted.
+        ''' </summary>
         Friend Shared Sub ComputeBreakCavity(settings As Global.Aegis.GlobalSettings, blast As Global.Aegis.Blast)
             Using viewport As New UU_CAD.CADViewportControl(), form As New Global.Aegis.IsosurfaceForm(settings, viewport, blast)
-                form.IsoDistance = 1.0
-                form.Resolution = 0.25
                 Click(form, "IsosurfaceForm_Shown")
                 WaitFor(Function() blast.BreakMesh IsNot Nothing)
+                Assert.Equal({2.0, 1.0}, {form.IsoDistance, form.Resolution})
+                DirectCast(form.Controls.Find("isoDistanceUnitNumericDisplayTextbox", True).Single(), Global.CalteNor.Common.BindingComponents.UnitNumericDisplayTextbox).Value = 1.0
+                Type(form, "resolutionUnitNumericDisplayTextbox", 0.25, "OnResolutionNumericTextbox")
+                Click(form, "OnIsoDistanceNumericTextbox")
+                WaitFor(Function() blast.BreakMesh IsNot Nothing AndAlso form.Controls.Find("okButton", True).Single().Enabled)
                 Click(form, "OnOkButtonClick")
             End Using
         End Sub
@@ -104,25 +117,38 @@ Namespace Aegis.Analysis
             Assert.InRange(blast.HostRockVolumeBroken, 0.93 * half, 1.07 * half)
         End Sub
 
-        ''' <summary>The field of the kind computed in the window Main's btn_create_field opens on the active blast, kept by OK.</summary>
+        ''' <summary>
+        ''' The field of the kind computed in the window Main's btn_create_field opens on the active blast: computed on
+        ''' opening at the starting resolution (1 m), then with the kind picked, a margin of 2 m and the resolution typed
+        ''' in, kept by OK (which validates the window's boxes first).
+        ''' </summary>
         Friend Shared Sub ComputeField(settings As Global.Aegis.GlobalSettings, blast As Global.Aegis.Blast, viewport As UU_CAD.CADViewportControl, kind As Global.Aegis.CreateFieldForm2.FieldType, resolution As Double)
             Using form As New Global.Aegis.CreateFieldForm2(settings, blast, viewport)
-                form.Field = kind
-                form.Resolution = resolution
-                form.ComputeMargin = 2
                 Click(form, "ComputeButton_Click")
                 WaitFor(Function() blast.Field IsNot Nothing)
+                Assert.Equal(1.0, form.Resolution)
+                DirectCast(form.Controls.Find(kind.ToString().ToLower() & "RadioButton", True).Single(), DevComponents.DotNetBar.Controls.CheckBoxX).Checked = True
+                Type(form, "marginUnitNumericDisplayTextbox", 2, "marginUnitNumericDisplayTextbox_Validated")
+                Type(form, "resolutionUnitNumericDisplayTextbox", resolution, "resolutionUnitNumericDisplayTextbox_Validated")
+                WaitFor(Function() blast.Field IsNot Nothing)
+                form.ValidateChildren(ValidationConstraints.None)
                 Click(form, "okButton_Click")
             End Using
         End Sub
+
+        ''' <summary>Settings whose blast has its energy (Klein) field computed at 0.5 m, shown in the viewport.</summary>
+        Private Shared Function NewSettingsWithEnergyField(viewport As UU_CAD.CADViewportControl, ByRef blast As Global.Aegis.Blast) As Global.Aegis.GlobalSettings
+            Dim settings = NewSettingsWithBlast(blast)
+            ComputeField(settings, blast, viewport, Global.Aegis.CreateFieldForm2.FieldType.Klein, 0.5)
+            Return settings
+        End Function
 
         ''' <summary>The energy field of a blast as Main's btn_create_field opens the window on the active blast (Klein field).</summary>
         <Fact>
         Public Sub EnergyFieldOfABlastFallsAwayFromItsCharges()
             Dim blast As Global.Aegis.Blast = Nothing
-            Dim settings = NewSettingsWithBlast(blast)
             Using viewport As New UU_CAD.CADViewportControl()
-                ComputeField(settings, blast, viewport, Global.Aegis.CreateFieldForm2.FieldType.Klein, 0.5)
+                NewSettingsWithEnergyField(viewport, blast)
             End Using
             Dim field = blast.Field
             Dim inPlane = ValueAt(field, New Point3(1, 0, 5.5))
@@ -152,6 +178,28 @@ Namespace Aegis.Analysis
             Next
             Dim expected = 700 * Math.Pow(sum, 0.7)
             Assert.InRange(ValueAt(blast.Field, New Point3(1, 0, 5.5)), 0.97 * expected, 1.03 * expected)
+        End Sub
+
+        ''' <summary>
+        ''' The iso-value window (MeshFieldForm2, tree ScalarField "Specific iso-value") on a blast's energy field: a
+        ''' broken volume typed in is met by the iso-value found for it.
+        ''' </summary>
+        <Fact>
+        Public Sub VolumeTypedIntoTheIsoValueWindowIsTheVolumeBroken()
+            Dim blast As Global.Aegis.Blast = Nothing
+            Using viewport As New UU_CAD.CADViewportControl()
+                Dim settings = NewSettingsWithEnergyField(viewport, blast)
+                Using form As New Global.Aegis.MeshFieldForm2(settings, blast, viewport, Nothing)
+                    Dim ok = form.Controls.Find("okButton", True).Single()
+                    Click(form, "MeshFieldWindow_Load")
+                    WaitFor(Function() ok.Enabled)
+                    Dim wanted = 0.8 * blast.OreVolumeBroken
+                    Type(form, "volumeUnitNumericDisplayTextbox", wanted, "VolumeUnitNumbericDisplayTextboxValidated")
+                    WaitFor(Function() ok.Enabled)
+                    Click(form, "OkButtonClick")
+                    Assert.InRange(blast.OreVolumeBroken, 0.95 * wanted, 1.05 * wanted)
+                End Using
+            End Using
         End Sub
 
     End Class

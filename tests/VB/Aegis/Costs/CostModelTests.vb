@@ -43,6 +43,30 @@ Namespace Aegis.Costs
             Assert.False(model.Valid)
         End Sub
 
+        ''' <summary>
+        ''' Scenario costs from the ribbon (btn_scenario_costs): nothing opens while no cost model is applied; with one
+        ''' applied (as the cost model selector's OK applies it) the window names the scenario and counts the model's
+        ''' rules that price its charges and those that price nothing.
+        ''' </summary>
+        <Fact>
+        Public Sub ScenarioCostsCountTheRulesOfTheAppliedModelThatPriceTheScenario()
+            Using window As New MainWindow.RibbonWindow()
+                Dim scenario = window.Settings.ActiveProject.ActiveScenario
+                window.Item(Of DevComponents.DotNetBar.ButtonItem)("btn_scenario_costs").RaiseClick()
+                Assert.Empty(Application.OpenForms.OfType(Of Global.Aegis.ScenarioCostsForm)())
+
+                Dim charge = window.RingSet.RingEntities(0).Ring.Holes(0).Charges(0)
+                Dim model As New Global.Aegis.CostModel() With {.Name = "Standard", .CurrencySymbol = "$"}
+                Dim explosive = Rule(Global.Aegis.CostRule.ProductType.Explosive, Global.Aegis.CostRule.GetExplosiveCostingName(charge, window.Settings.ActiveProject.Metric), 1.2)
+                explosive.CostUnit = Global.UUBase.Common.Math.Units.Cost.unit.per_kg
+                model.CostRules.Add(explosive)
+                model.CostRules.Add(Rule(Global.Aegis.CostRule.ProductType.Primer, "Booster 400 g", 12.5))
+                scenario.CostsApplied = New Global.Aegis.ScenarioCosts(scenario, model)
+                Dim form = window.Click(Of Global.Aegis.ScenarioCostsForm)("btn_scenario_costs")
+                Assert.Equal({scenario.ID, "1", "1"}, {"lbl_scenario_name", "lbl_costs_used", "lbl_costs_unused"}.Select(Function(name) form.Controls.Find(name, True).Single().Text))
+            End Using
+        End Sub
+
     End Class
 
 End Namespace

@@ -33,6 +33,21 @@ Namespace Aegis.Forms
             End Using
         End Sub
 
+        ''' <summary>
+        ''' The break workbook from the ribbon (btn_break_workbook): its start screen's unit charge button opens the unit
+        ''' charge calculator on a page of its own, in the project's units.
+        ''' </summary>
+        <Fact>
+        Public Sub UnitChargeCalculatorOpensOnItsPageInTheProjectsUnits()
+            Using window As New MainWindow.RibbonWindow()
+                window.Settings.ActiveProject.Metric = True
+                Dim workbook = window.Click(Of Global.Aegis.DesignerBreakCalculatorDock)("btn_break_workbook")
+                DirectCast(workbook.StartScreen.Controls.Find("btn_unit_charge", True).Single(), Button).PerformClick()
+                Dim calculator = workbook.Pages(workbook.Pages.Count - 1).Controls.OfType(Of Global.Aegis.UnitChargeCalculatorView)().Single()
+                Assert.True(calculator.IsProjectMetric)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
