@@ -23,6 +23,14 @@ Partial Public Class BME_ResultsGrid
     Private _BME As BlockModelEvaluation.BlockModelEvaluationRings
     Private _displayBaseUnits As Boolean
 
+    ''' <summary>A read-only grid of two columns: each result's name and its value.</summary>
+    Public Sub New()
+        _colDisplayName = New GridColumn(String.Empty) With {.ReadOnly = True, .AutoSizeMode = ColumnAutoSizeMode.AllCells}
+        _colValue = New GridColumn(My.Resources.UI_Strings.str_Value) With {.ReadOnly = True, .AutoSizeMode = ColumnAutoSizeMode.Fill}
+        PrimaryGrid.Columns.Add(_colDisplayName)
+        PrimaryGrid.Columns.Add(_colValue)
+    End Sub
+
     ''' <summary>
     ''' Must run once before SetActiveItem, since it creates the row list and the converters.
     ''' Binds the two columns by property name to BaseRowUnitObject.

@@ -61,7 +61,7 @@ Public Class BMEvaluateControl
         AddHandler AttributesListBox.ItemCheck, AddressOf OnCheckedListboxAttributesItemCheck
         AddHandler DisplayRingsTree.SelectedItemChanged, AddressOf DisplayRingsTreeSelectedItemChanged
 
-        If Not GlobalSettings.License.CurrentDesignerLicense.BlockModelEvaluation Then
+        If Not (GlobalSettings.License?.CurrentDesignerLicense IsNot Nothing AndAlso GlobalSettings.License.CurrentDesignerLicense.BlockModelEvaluation) Then
             ' This handler is added above, so setting the index applies the mode 2 layout and,
             ' through the binding, sets the controller's mode; the selector is then hidden.
             calculationCombobox.SelectedIndex = 2
@@ -124,7 +124,7 @@ Public Class BMEvaluateControl
     End Sub
 
     Private Sub OnFindPatternFileClicked(sender As Object, e As EventArgs)
-        Dim filter As String = String.Format("{0}|*.{0}", ProjectConstants.Mesh_DatamineFileExtension)
+        Dim filter As String = ProjectConstants.ConstructExtensionFilter(ProjectConstants.SupportedExtensions.Datamine)
         Dim files As String() = UserPrompts.OpenFileDialogPrompt(Me, My.Resources.UI_Strings.str_Select_the_block_model_file, filter, False)
         If files Is Nothing OrElse files.Length = 0 Then
             Return

@@ -25,7 +25,7 @@ Public Class BlockModelImport
 
     Private Sub LoadDefaultFileName()
         Dim fileName As String = Common.UserPrompts.OpenFileDialogPrompt(Me, My.Resources.UI_Strings.str_Select_Datamine_File,
-                                                                        String.Format("*.{0}", ProjectConstants.Mesh_DatamineFileExtension))
+                                                                        ProjectConstants.ConstructExtensionFilter(ProjectConstants.SupportedExtensions.Datamine))
         ' A cancelled dialog gives no name, so any earlier selection stays in place.
         If Not String.IsNullOrEmpty(fileName) Then
             fileNameStromaTextbox.Text = fileName

@@ -61,30 +61,30 @@ Public Class BridgeRingOutlinesControl
         cb_include_slot.DataBindings.Clear()
         ' OnPropertyChanged writes to the controller on every change instead of waiting for
         ' validation.
-        cb_include_slot.DataBindings.Add("Checked", Controller.GenerateOutlineController, "include_slot_charge", True, DataSourceUpdateMode.OnPropertyChanged)
+        cb_include_slot.DataBindings.Add("Checked", Controller.GenerateOutlineController, GenerateRingOutlineController.PI_INCLUDE_SLOT, True, DataSourceUpdateMode.OnPropertyChanged)
 
         dui_collar_offset.DataBindings.Clear()
-        dui_collar_offset.DataBindings.Add("Value", Controller.GenerateOutlineController, "collar_offset", True, DataSourceUpdateMode.OnPropertyChanged)
+        dui_collar_offset.DataBindings.Add("Value", Controller.GenerateOutlineController, GenerateRingOutlineController.PI_COLLAR_OFFSET, True, DataSourceUpdateMode.OnPropertyChanged)
 
 
         dui_toe_offset.DataBindings.Clear()
-        dui_toe_offset.DataBindings.Add("Value", Controller.GenerateOutlineController, "toe_offset", True, DataSourceUpdateMode.OnPropertyChanged)
+        dui_toe_offset.DataBindings.Add("Value", Controller.GenerateOutlineController, GenerateRingOutlineController.PI_TOE_OFFSET, True, DataSourceUpdateMode.OnPropertyChanged)
 
         dui_left_offset.DataBindings.Clear()
-        dui_left_offset.DataBindings.Add("Value", Controller.GenerateOutlineController, "left_offset", True, DataSourceUpdateMode.OnPropertyChanged)
+        dui_left_offset.DataBindings.Add("Value", Controller.GenerateOutlineController, GenerateRingOutlineController.PI_LEFT_OFFSET, True, DataSourceUpdateMode.OnPropertyChanged)
 
         dui_right_offset.DataBindings.Clear()
-        dui_right_offset.DataBindings.Add("Value", Controller.GenerateOutlineController, "right_offset", True, DataSourceUpdateMode.OnPropertyChanged)
+        dui_right_offset.DataBindings.Add("Value", Controller.GenerateOutlineController, GenerateRingOutlineController.PI_RIGHT_OFFSET, True, DataSourceUpdateMode.OnPropertyChanged)
 
         textbox_name.DataBindings.Clear()
-        textbox_name.DataBindings.Add("Text", Controller.GenerateOutlineController, "OutlineName", True, DataSourceUpdateMode.OnPropertyChanged)
+        textbox_name.DataBindings.Add("Text", Controller.GenerateOutlineController, GenerateRingOutlineController.PI_GROUP_NAME, True, DataSourceUpdateMode.OnPropertyChanged)
 
         cb_wireframe_enable.DataBindings.Clear()
         ' This checkbox also drives panel_extend visibility through its CheckedChanged handler.
-        cb_wireframe_enable.DataBindings.Add("Checked", Controller.GenerateOutlineController, "assume_convex_outline", True, DataSourceUpdateMode.OnPropertyChanged)
+        cb_wireframe_enable.DataBindings.Add("Checked", Controller.GenerateOutlineController, GenerateRingOutlineController.PI_EXTEND_TO_MESH, True, DataSourceUpdateMode.OnPropertyChanged)
 
         cb_stope_limit.DataBindings.Clear()
-        cb_stope_limit.DataBindings.Add("Checked", Controller.GenerateOutlineController, "asssume_spline_at_stope_limits", True, DataSourceUpdateMode.OnPropertyChanged)
+        cb_stope_limit.DataBindings.Add("Checked", Controller.GenerateOutlineController, GenerateRingOutlineController.PI_LIMIT_TO_STOPE_LIMIT, True, DataSourceUpdateMode.OnPropertyChanged)
 
     End Sub
 

@@ -381,7 +381,7 @@ Partial Public Class Main
             SetToolbarButtonState(showProjectFieldButton, _showBlockModelAsGradeField, False)
 
             'Allows others to be notified of property changes in this control
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("ShowGradeModel"))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(SHOW_BLOCK_MODEL_AS_GRADE_FIELD_PROPERTY_IDENTIFIER))
         End Set
     End Property
 

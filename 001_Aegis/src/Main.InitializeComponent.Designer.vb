@@ -1719,6 +1719,7 @@ Partial Class Main
         '
         'meshGradeFieldButton
         '
+        Me.meshGradeFieldButton.Enabled = False
         Me.meshGradeFieldButton.Name = "meshGradeFieldButton"
         Me.meshGradeFieldButton.Text = "Mesh Grade Field"
         '

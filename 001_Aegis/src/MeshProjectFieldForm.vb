@@ -192,6 +192,8 @@ Public Class MeshProjectFieldForm
 
     Private Sub MeshProjectFieldForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         keepCadmeshOnClose = True
+        ' The designer leaves the box without the rounding its Validated handler compares with.
+        isoValueNumericTextBox.RoundingProvider = New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.Nearest, 0.01)
         CADViewportControl.Enabled = True
         RestartBackgroundProcess()
     End Sub

@@ -127,7 +127,8 @@ Namespace UU_IO.Datamine.Readers
         _BlockModel = New BlockModel(origin, blockModelSize, CInt(numberOfColumns), CInt(numberOfRows), CInt(numberOfLevels), attributeNames.ToArray, FileName, CInt(rotationAxis1), CInt(rotationAxis2), CInt(rotationAxis3), rotationAngle1, rotationAngle2, rotationAngle3, offsetX, offsetY, offsetZ)
       End If
 
-      Dim ijkIndex = Fields.IndexOf(FindField("ijk"))
+      ' Records hold the stored fields only, so each is found by its place among them.
+      Dim ijkIndex = recordFields.IndexOf(FindField("ijk"))
 
       ' An implicit xinc has no per-record offset, so each record is treated as one whole block.
       If FindField("xinc").IsImplicit Then
@@ -147,13 +148,13 @@ Namespace UU_IO.Datamine.Readers
 
       Else
         ' Every record holds a cell with its own offset and size
-        Dim xincIndex = Fields.IndexOf(FindField("xinc"))
-        Dim yincIndex = Fields.IndexOf(FindField("yinc"))
-        Dim zincIndex = Fields.IndexOf(FindField("zinc"))
+        Dim xincIndex = recordFields.IndexOf(FindField("xinc"))
+        Dim yincIndex = recordFields.IndexOf(FindField("yinc"))
+        Dim zincIndex = recordFields.IndexOf(FindField("zinc"))
 
-        Dim fxCellIndex = Fields.IndexOf(FindField("fxcell"))
-        Dim fyCellIndex = Fields.IndexOf(FindField("fycell"))
-        Dim fzCellIndex = Fields.IndexOf(FindField("fzcell"))
+        Dim fxCellIndex = recordFields.IndexOf(FindField("fxcell"))
+        Dim fyCellIndex = recordFields.IndexOf(FindField("fycell"))
+        Dim fzCellIndex = recordFields.IndexOf(FindField("fzcell"))
 
         For Each row As List(Of Object) In DataRecords
           Dim currentRow = CInt(CDbl(row.Item(ijkIndex)))

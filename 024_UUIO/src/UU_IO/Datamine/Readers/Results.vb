@@ -38,7 +38,8 @@ Namespace UU_IO.Datamine.Readers
         ''' their default value.
         ''' </summary>
         Public Sub New(ByVal triangle_field_identifier As String, ByVal fields As List(Of DMFieldColumn), ByVal records As List(Of List(Of Object)))
-            _triangleFieldIdentifier = triangle_field_identifier
+            ' A Datamine field name holds eight characters, so a longer identifier is found by those.
+            _triangleFieldIdentifier = If(triangle_field_identifier.Length > 8, triangle_field_identifier.Substring(0, 8), triangle_field_identifier)
             _FormatedDataRecords = New List(Of DMResultsRow)
             For Each record As List(Of Object) In records
                 Dim row As New DMResultsRow
