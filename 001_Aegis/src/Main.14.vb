@@ -324,8 +324,13 @@ Partial Public Class Main
     End Sub
 
     Private Sub On_ReportNewOrEditInvoked(ByVal sender As Object, ByVal e As ReportGalleryBuilder2.ReportNewOrEditEventArgs)
-        ' With no item chosen, a blank report of the requested type is created.
-        Dim selectedReport As Report = If(e.Item Is Nothing, New Report With {.Type = e.ReportType}, e.Item)
+        ' With no item chosen, a blank report of the requested type is created, with one blank page
+        ' as the editor keeps at least one.
+        Dim selectedReport As Report = e.Item
+        If selectedReport Is Nothing Then
+            selectedReport = New Report With {.Type = e.ReportType}
+            selectedReport.Add(New ReportPage())
+        End If
         ' The editor is not opened while the project holds objects that fail this check.
         Dim result As OperationResult = Debugging.ProjectHealthChecks.CheckForNullDatabaseProducts(myu.ActiveProject)
         If Not result.Pass Then

@@ -241,10 +241,11 @@ Partial Public Class Main
 
     Private Sub ExportAllTemplates()
         Dim exportDir As String
-        ' The folder dialog starts in the parent of the project's location. An empty result means
-        ' the user cancelled, and nothing is exported. The returned path lists are not needed here
-        ' because the files stay in the chosen folder.
-        exportDir = UserPrompts.BrowseFolderDialogPrompt(Me, UI_Strings.str_Select_Export_Folder, Directory.GetParent(myu.ActiveProject.Header.Location).ToString())
+        ' The folder dialog starts in the project's folder (its location is the folder, not the
+        ' file); a project never saved has none, and the prompt falls back to the documents folder.
+        ' An empty result means the user cancelled, and nothing is exported. The returned path
+        ' lists are not needed here because the files stay in the chosen folder.
+        exportDir = UserPrompts.BrowseFolderDialogPrompt(Me, UI_Strings.str_Select_Export_Folder, myu.ActiveProject.Header.Location)
         If Not String.IsNullOrEmpty(exportDir) Then
             ExportAllReportsToTempFolder(exportDir)
             ExportAllSlotPatternsToTempFolder(exportDir)

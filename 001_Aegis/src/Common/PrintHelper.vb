@@ -220,6 +220,8 @@ Namespace Common
 
                 'Change the default Print Button
                 Dim ts As ToolStrip = CType(Me.Controls("ToolStrip1"), ToolStrip)
+                ' Mono's preview has no such tool strip: its own print button prints the document.
+                If ts Is Nothing Then Return
                 Dim oldButton As ToolStripButton = CType(ts.Items("PrintToolStripButton"), ToolStripButton)
                 Dim newButton As New ToolStripButton
 

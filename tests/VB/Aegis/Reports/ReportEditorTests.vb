@@ -1,49 +1,62 @@
-Imports System.Drawing.Printing
 Imports System.IO
 Imports System.Reflection
 
 Namespace Aegis.Reports
 
     ''' <summary>
-    ''' The report editor as the main window opens it for a new scenario report (Main.14, On_ReportNewOrEditInvoked with no tag),
-    ''' on a report whose page holds a text item: it sets up its page editor, the document its preview and print buttons hand on
-    ''' draws the page, and printing it to a file writes the page. It needs a default printer (Mono reads printers through CUPS:
-    ''' a running cupsd with a cups-pdf queue as the default).
+    ''' A new scenario report from the ribbon gallery's "New" (Main.14, On_ReportNewOrEditInvoked with no template): the
+    ''' editor opens on its one blank page, its preview opens and the preview's print button prints the report to the
+    ''' default printer. That is a CUPS PDF queue (Mono finds printers through CUPS; CI installs and starts one), which
+    ''' writes a PDF file into the printing user's PDF folder.
     ''' </summary>
     Public Class ReportEditorTests
 
+        Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+
+        ''' <summary>The PDF files the queue wrote since the given time (in the home folder the system gives the user, or for no user).</summary>
+        Private Shared Function PdfsSince(start As DateTime) As IEnumerable(Of String)
+            Dim home = File.ReadAllLines("/etc/passwd").Select(Function(line) line.Split(":"c)).First(Function(f) f(0) = Environment.UserName)(5)
+            Return {Path.Combine(home, "PDF"), "/var/spool/cups-pdf/ANONYMOUS"}.Where(AddressOf Directory.Exists).
+                SelectMany(Function(folder) Directory.GetFiles(folder, "*.pdf")).Where(Function(f) File.GetLastWriteTime(f) >= start)
+        End Function
+
         <Fact>
-        Public Sub EditorOpensPreviewsAndPrintsTheReportToAFile()
-            Dim settings As New Global.Aegis.GlobalSettings()
-            settings.ActiveProject = settings.CreateDefaultProject()
-            Dim report As New Global.Aegis.Report() With {.ID = "Scenario sheet", .Type = Global.Aegis.Report.ReportType.ScenarioReport}
-            Dim page As New Global.Aegis.ReportPage()
-            page.Add(New Global.Aegis.TextItem() With {.Text = "Scenario report", .Location = New Point(50, 50), .Size = New Size(300, 40)})
-            report.Add(page)
-            Dim file = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".ps")
-            Try
-                Using editor As New Global.Aegis.ReportEditor(settings, settings.ActiveProject.ActiveScenario, Nothing, Nothing, report, Nothing)
-                    editor.Show()
-                    Application.DoEvents()
-                    Dim pageEditor = DirectCast(editor.Controls.Find("ClientPanel1", True).Single(), Control).Controls.OfType(Of Global.Aegis.ReportPageEditor)().Single()
+        Public Sub NewReportOpensOnABlankPagePreviewsAndPrintsToThePdfQueue()
+            Dim start = DateTime.Now.AddSeconds(-1)
+            Dim pages = -1
+            Using window As New MainWindow.RibbonWindow()
+                ModalDialogs.Answer(Function(f) TypeOf f Is Global.Aegis.ReportEditor,
+                                    Sub(editor)
+                                        pages = DirectCast(editor, Global.Aegis.ReportEditor).CurrentReport.Count
+                                        ModalDialogs.Answer(Function(f) TypeOf f Is PrintPreviewDialog,
+                                                            Sub(preview)
+                                                                Dim print = preview.Controls.OfType(Of ToolBar)().Single().Buttons.Cast(Of ToolBarButton)().First(Function(b) b.ToolTipText = "Print")
+                                                                GetType(PrintPreviewDialog).GetMethod("OnClickToolBarButton", Flags).Invoke(preview, {preview, New ToolBarButtonClickEventArgs(print)})
+                                                                preview.Close()
+                                                            End Sub)
+                                        editor.GetType().GetMethod("print_preview", Flags).Invoke(editor, {editor, EventArgs.Empty})
+                                        editor.Close()
+                                    End Sub)
+                Dim args As New Global.Aegis.ReportGalleryBuilder2.ReportNewOrEditEventArgs(Nothing, Global.Aegis.Report.ReportType.ScenarioReport, Nothing)
+                GetType(Global.Aegis.Main).GetMethod("On_ReportNewOrEditInvoked", Flags).Invoke(window.Main, {window.Main, args})
+            End Using
+            Assert.Equal(1, pages)
+            Assert.True(Threading.SpinWait.SpinUntil(Function() PdfsSince(start).Any(), 60000))
+        End Sub
 
-                    ' The document the editor's preview and print buttons hand on (print_document_builder).
-                    Dim document = DirectCast(GetType(Global.Aegis.ReportEditor).GetMethod("print_document_builder", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(editor, Nothing), PrintDocument)
-                    Dim preview As New PreviewPrintController()
-                    document.PrintController = preview
-                    document.Print()
-                    Dim image = DirectCast(preview.GetPreviewPageInfo().Single().Image, Bitmap)
-                    Assert.True(Enumerable.Range(50, 300).Any(Function(x) Enumerable.Range(50, 40).Any(Function(y) image.GetPixel(x, y).R < 128)))
-
-                    document.PrintController = New StandardPrintController()
-                    document.PrinterSettings.PrintToFile = True
-                    document.PrinterSettings.PrintFileName = file
-                    document.Print()
-                    Assert.True(New FileInfo(file).Length > 0)
-                End Using
-            Finally
-                IO.File.Delete(file)
-            End Try
+        ''' <summary>Export all templates (Main.21, the application menu) of a project never saved offers the folder to export to.</summary>
+        <Fact>
+        Public Sub ExportOfAllTemplatesOfAnUnsavedProjectAsksForItsFolder()
+            Dim asked = False
+            Using window As New MainWindow.RibbonWindow()
+                ModalDialogs.Answer(Function(f) f.GetType().GetField("owner", Flags)?.GetValue(f).GetType() Is GetType(FolderBrowserDialog),
+                                    Sub(dialog)
+                                        asked = True
+                                        dialog.DialogResult = DialogResult.Cancel
+                                    End Sub)
+                GetType(Global.Aegis.Main).GetMethod("ExportAllTemplates", Flags).Invoke(window.Main, Nothing)
+            End Using
+            Assert.True(asked)
         End Sub
 
     End Class
