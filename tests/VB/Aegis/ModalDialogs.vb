@@ -24,13 +24,15 @@ Namespace Aegis
             Return timer
         End Function
 
-        ''' <summary>Answers the next open-file dialog with the file, as if typed in its name box and opened.</summary>
+        ''' <summary>Answers the next open-file dialog with the file, as if picked and opened (leaving Mono's list of recent files as it was).</summary>
         Friend Shared Sub PickFile(path As String)
             Answer(Function(f) TypeOf DialogOf(f) Is FileDialog,
                    Sub(f)
                        Dim dialog = DialogOf(f)
-                       DirectCast(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(dialog), ComboBox).Text = path
-                       GetType(FileDialog).GetMethod("OnClickOpenSaveButton", Flags).Invoke(dialog, {dialog, EventArgs.Empty})
+                       GetType(FileDialog).GetField("fileNames", Flags).SetValue(dialog, {path})
+                       ' Closed with OK, not by its Open button (which adds the file to the recent files other dialogs list).
+                       GetType(FileDialog).GetField("disable_form_closed_event", Flags).SetValue(dialog, True)
+                       f.DialogResult = DialogResult.OK
                    End Sub)
         End Sub
 

@@ -130,7 +130,8 @@ Namespace Aegis.Analysis
                 DirectCast(form.Controls.Find(kind.ToString().ToLower() & "RadioButton", True).Single(), DevComponents.DotNetBar.Controls.CheckBoxX).Checked = True
                 Type(form, "marginUnitNumericDisplayTextbox", 2, "marginUnitNumericDisplayTextbox_Validated")
                 Type(form, "resolutionUnitNumericDisplayTextbox", resolution, "resolutionUnitNumericDisplayTextbox_Validated")
-                WaitFor(Function() blast.Field IsNot Nothing)
+                ' The field of the last values (a run they stopped may have posted its own before).
+                WaitFor(Function() blast.Field IsNot Nothing AndAlso Math.Abs(blast.Field.U.magnitude() - resolution) < 0.000001)
                 form.ValidateChildren(ValidationConstraints.None)
                 Click(form, "okButton_Click")
             End Using
