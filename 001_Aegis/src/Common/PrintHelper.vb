@@ -220,8 +220,17 @@ Namespace Common
 
                 'Change the default Print Button
                 Dim ts As ToolStrip = CType(Me.Controls("ToolStrip1"), ToolStrip)
-                ' Mono's preview has no such tool strip: its own print button prints the document.
-                If ts Is Nothing Then Return
+                ' Mono's preview has a tool bar instead, whose print button prints nothing and whose preview leaves its
+                ' own print controller on the document: that button shows the print dialog too, printing to the printer.
+                If ts Is Nothing Then
+                    Dim bar = Me.Controls.OfType(Of ToolBar)().Single()
+                    AddHandler bar.ButtonClick, Sub(s, args)
+                                                    If args.Button IsNot bar.Buttons(0) Then Return
+                                                    Me.Document.PrintController = New StandardPrintController()
+                                                    PrintClicked(s, args)
+                                                End Sub
+                    Return
+                End If
                 Dim oldButton As ToolStripButton = CType(ts.Items("PrintToolStripButton"), ToolStripButton)
                 Dim newButton As New ToolStripButton
 

@@ -37,7 +37,7 @@ Namespace Aegis
         End Sub
 
         ''' <summary>The common dialog a window of Mono's shows, if it is one.</summary>
-        Private Shared Function DialogOf(window As Form) As CommonDialog
+        Friend Shared Function DialogOf(window As Form) As CommonDialog
             Dim owner = window.GetType().GetField("owner", Flags)
             Return If(owner Is Nothing, Nothing, TryCast(owner.GetValue(window), CommonDialog))
         End Function

@@ -5,8 +5,8 @@ Namespace Aegis.Reports
 
     ''' <summary>
     ''' A new scenario report from the ribbon gallery's "New" (Main.14, On_ReportNewOrEditInvoked with no template): the
-    ''' editor opens on its one blank page, its preview opens and the preview's print button prints the report to the
-    ''' default printer. That is a CUPS PDF queue (Mono finds printers through CUPS; CI installs and starts one), which
+    ''' editor opens on its one blank page, its preview opens and the preview's print button prints the report, through the
+    ''' print dialog, to the default printer. That is a CUPS PDF queue (Mono finds printers through CUPS; CI installs and starts one), which
     ''' writes a PDF file into the printing user's PDF folder.
     ''' </summary>
     Public Class ReportEditorTests
@@ -30,8 +30,14 @@ Namespace Aegis.Reports
                                         pages = DirectCast(editor, Global.Aegis.ReportEditor).CurrentReport.Count
                                         ModalDialogs.Answer(Function(f) TypeOf f Is PrintPreviewDialog,
                                                             Sub(preview)
-                                                                Dim print = preview.Controls.OfType(Of ToolBar)().Single().Buttons.Cast(Of ToolBarButton)().First(Function(b) b.ToolTipText = "Print")
-                                                                GetType(PrintPreviewDialog).GetMethod("OnClickToolBarButton", Flags).Invoke(preview, {preview, New ToolBarButtonClickEventArgs(print)})
+                                                                ' The print dialog the preview's print button opens: printed on its default printer.
+                                                                ModalDialogs.Answer(Function(f) TypeOf ModalDialogs.DialogOf(f) Is PrintDialog,
+                                                                                    Sub(f) GetType(PrintDialog).GetMethod("OnClickOkButton", Flags).Invoke(ModalDialogs.DialogOf(f), {f, EventArgs.Empty}))
+                                                                ' The user sees the page drawn before printing it.
+                                                                DirectCast(preview, PrintPreviewDialog).PrintPreviewControl.Refresh()
+                                                                Dim bar = preview.Controls.OfType(Of ToolBar)().Single()
+                                                                Dim print = bar.Buttons.Cast(Of ToolBarButton)().First(Function(b) b.ToolTipText = "Print")
+                                                                GetType(ToolBar).GetMethod("OnButtonClick", Flags).Invoke(bar, {New ToolBarButtonClickEventArgs(print)})
                                                                 preview.Close()
                                                             End Sub)
                                         editor.GetType().GetMethod("print_preview", Flags).Invoke(editor, {editor, EventArgs.Empty})
