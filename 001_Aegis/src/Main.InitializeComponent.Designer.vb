@@ -1739,6 +1739,7 @@ Partial Class Main
         '
         'meshGradeFieldButton
         '
+        Me.meshGradeFieldButton.Enabled = False
         Me.meshGradeFieldButton.Name = "meshGradeFieldButton"
         Me.meshGradeFieldButton.Text = "Mesh Grade Field"
         '
