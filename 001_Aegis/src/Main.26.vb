@@ -204,8 +204,6 @@ Partial Public Class Main
     End Sub
 
     Private Sub btn_scenario_costs_Click(sender As Object, e As EventArgs) Handles btn_scenario_costs.Click
-        ' A scenario with no cost model applied has no costs to show (the analyzer options keep the button off then).
-        If Me._local_settings.ActiveProject.ActiveScenario.CostsApplied Is Nothing Then Return
         Me.ShowChildForm(New ScenarioCostsForm(Me._local_settings, Me._local_settings.ActiveProject.ActiveScenario.CostsApplied))
     End Sub
 

@@ -2139,11 +2139,13 @@ Partial Class Main
         '
         'btn_remove_cost_model
         '
+        Me.btn_remove_cost_model.Enabled = False
         Me.btn_remove_cost_model.Name = "btn_remove_cost_model"
         Me.btn_remove_cost_model.Text = "Remove Cost Model"
         '
         'btn_scenario_costs
         '
+        Me.btn_scenario_costs.Enabled = False
         Me.btn_scenario_costs.Name = "btn_scenario_costs"
         Me.btn_scenario_costs.Text = "Scenario Costs"
         '

@@ -44,16 +44,15 @@ Namespace Aegis.Costs
         End Sub
 
         ''' <summary>
-        ''' Scenario costs from the ribbon (btn_scenario_costs): nothing opens while no cost model is applied; with one
-        ''' applied (as the cost model selector's OK applies it) the window names the scenario and counts the model's
-        ''' rules that price its charges and those that price nothing.
+        ''' Scenario costs from the ribbon (btn_scenario_costs): the button starts off, as the analyzer options do until a
+        ''' cost model is applied (and licensed); with one applied (as the cost model selector's OK applies it) the window
+        ''' names the scenario and counts the model's rules that price its charges and those that price nothing.
         ''' </summary>
         <Fact>
         Public Sub ScenarioCostsCountTheRulesOfTheAppliedModelThatPriceTheScenario()
             Using window As New MainWindow.RibbonWindow()
                 Dim scenario = window.Settings.ActiveProject.ActiveScenario
-                window.Item(Of DevComponents.DotNetBar.ButtonItem)("btn_scenario_costs").RaiseClick()
-                Assert.Empty(Application.OpenForms.OfType(Of Global.Aegis.ScenarioCostsForm)())
+                Assert.False(window.Item(Of DevComponents.DotNetBar.ButtonItem)("btn_scenario_costs").Enabled)
 
                 Dim charge = window.RingSet.RingEntities(0).Ring.Holes(0).Charges(0)
                 Dim model As New Global.Aegis.CostModel() With {.Name = "Standard", .CurrencySymbol = "$"}
