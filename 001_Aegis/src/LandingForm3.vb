@@ -64,7 +64,7 @@ Public Class LandingForm3
             .HeaderText = My.Resources.UI_Strings.str_Created_By,
             .AllowEdit = False,
             .ReadOnly = True,
-            .DataPropertyName = "Owner",
+            .DataPropertyName = "CreatedBy",
             .MinimumWidth = 100
         }
 
@@ -73,7 +73,7 @@ Public Class LandingForm3
             .HeaderText = My.Resources.UI_Strings.str_Last_Modified,
             .AllowEdit = False,
             .ReadOnly = True,
-            .DataPropertyName = "LastModified",
+            .DataPropertyName = "LastModifiedDate",
             .EditorType = GetType(DateTime),
             .MinimumWidth = 140
         }
@@ -83,7 +83,7 @@ Public Class LandingForm3
             .HeaderText = My.Resources.UI_Strings.str_Create_Date,
             .AllowEdit = False,
             .ReadOnly = True,
-            .DataPropertyName = "Created",
+            .DataPropertyName = "CreateDate",
             .EditorType = GetType(DateTime),
             .MinimumWidth = 140
         }
@@ -112,6 +112,7 @@ Public Class LandingForm3
         ' behave the same.
         Dim fileContextMenu = New FileRowContextMenu
         recentDocumentsGrid.CellContextMenu = fileContextMenu
+        AddHandler recentDocumentsGrid.MouseClick, AddressOf recentDocumentsGrid.MouseClickHandler_Click
         AddHandler fileContextMenu.OpenPressed, AddressOf OpenRecentMenuItem_Click
         AddHandler fileContextMenu.OpenFileLocationPressed, AddressOf OpenDirectoryToolStripMenuItem_Click
         AddHandler fileContextMenu.RemoveItemFromListPressed, AddressOf RemoveFromListToolStripMenuItem_Click
@@ -127,7 +128,6 @@ Public Class LandingForm3
                 _global.ActiveProject = Project.LoadFromFile(filepath, Owner, _global)
                 _global.ActiveProject.IsDirty = False
                 Application.DoEvents()
-                Me.Close()
             Catch ex As calmeZo.Aegis.Base.Exceptions.NewerReleaseOfAegisException
                 calmeZo.UI.Controls.Dialogs.CustomMessageBox.ShowOk(
                     Me,
@@ -173,7 +173,8 @@ Public Class LandingForm3
         ' Location folder.
         Dim filePath As String = Path.Combine(header.Location, header.Id & ProjectConstants.ProjectFileExtension)
         If File.Exists(filePath) Then
-            OpenProjectFromFile(filePath)
+            ' Closed once the form is enabled again: a disabled form ignores Close under Mono.
+            If OpenProjectFromFile(filePath) Then Close()
         Else
             MessageBox.Show(Me, My.Resources.UI_Strings.str_The_selected_file_doesn_exist, My.Resources.UI_Strings.str_File_Not_Found, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             ' An entry whose file is gone is dropped from the global recent list.

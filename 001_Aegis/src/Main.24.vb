@@ -59,7 +59,8 @@ Partial Public Class Main
 
 #Region "Drag and Drop"
 
-    Private blastMesh_importedExtensions As List(Of String)
+    ' A drop is accepted when its files are project or wireframe files.
+    Private blastMesh_importedExtensions As List(Of String) = ProjectConstants.Mesh_ValidMeshExtensions.Concat({ProjectConstants.ProjectFileExtension}).ToList()
 
     Private Sub CheckforCivilProject(sender As Object, e As DragEventArgs) Handles MyBase.DragEnter
         Dim files As String() = Nothing
@@ -178,10 +179,10 @@ Partial Public Class Main
 
     Private Function FileMatchesExtensions(fileName As String, extensions As List(Of String)) As Boolean
         For Each extension In extensions
-            If Not HasExtension(fileName, extension) Then Return False
+            If HasExtension(fileName, extension) Then Return True
         Next
 
-        Return True
+        Return False
     End Function
 
     Private Function HasExtension(fileName As String, extension As String) As Boolean

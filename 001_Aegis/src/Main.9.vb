@@ -44,6 +44,7 @@ Partial Public Class Main
             .add(Me, "ActiveHostRock", "HostRock")
             .add(Me, "ActiveLegend", "Legend")
             .add(Me, "BlockModel", "BlockModel")
+            .add(ProjectTreeControl, "ProjectTree", "ProjectTree")
             ' The 3-D view shows the project's wireframes, lines, planes and rings.
             .add(CadViewport, "CADMeshes", "CADMeshes")
             .add(CadViewport, "CADPaths", "CADPaths")

@@ -36,7 +36,7 @@ Partial Public Class SelectableRingObjectsTree
     Private _treeRootLevel As LeavesNode
     Private Shared _lengthConverter As UUBase.Common.Math.Units.LengthConverter = New UUBase.Common.Math.Units.LengthConverter(UUBase.Common.Math.Units.Length.Unit.Millimeter, UUBase.Common.Math.Units.Length.Unit.Meter)
     Private _isExpandAll As Boolean
-    Private _levelsOfSubtree As LeavesNode
+    Private _levelsOfSubtree As LeavesNode = LeavesNode.Ring
 
     Public ReadOnly Property DisplayLeavesNode As LeavesNode
         Get
@@ -749,10 +749,8 @@ Partial Public Class SelectableRingObjectsTree
         ''' <summary>A node of the hole, shown with its ID; a locked hole gets no check box.</summary>
         Public Sub New(hole As Hole, ring As RingEntity, levelsOfSubtree As LeavesNode)
             _hole = hole
-            _cell = Cells(0)
             Text = hole.Id
-            _cell.CheckBoxStyle = DevComponents.DotNetBar.eCheckBoxStyle.CheckBox
-            _cell.CheckBoxVisible = Not hole.IsLocked
+            _cell = AddCheckBoxCell(Me, Not hole.IsLocked)
         End Sub
 
         Public ReadOnly Property ItemCheckBoxVisible As Boolean
@@ -776,10 +774,8 @@ Partial Public Class SelectableRingObjectsTree
 
         Public Sub New(slot As Slot, ring As RingEntity, levelsOfSubtree As LeavesNode)
             _slot = slot
-            _cell = Cells(0)
             Text = slot.Id
-            _cell.CheckBoxStyle = DevComponents.DotNetBar.eCheckBoxStyle.CheckBox
-            _cell.CheckBoxVisible = True
+            _cell = AddCheckBoxCell(Me, True)
         End Sub
 
         Public ReadOnly Property ItemCheckBoxVisible As Boolean
@@ -804,10 +800,8 @@ Partial Public Class SelectableRingObjectsTree
         ''' <summary>A node of the charge, shown with its number in the hole and its explosive.</summary>
         Public Sub New(charge As Charge, ring As RingEntity, levelsOfSubtree As LeavesNode, isMetric As Boolean, stageId As Integer)
             _charge = charge
-            _cell = Cells(0)
             Text = String.Format("{0} {1}", stageId, charge.Explosive?.ID)
-            _cell.CheckBoxStyle = DevComponents.DotNetBar.eCheckBoxStyle.CheckBox
-            _cell.CheckBoxVisible = True
+            _cell = AddCheckBoxCell(Me, True)
         End Sub
 
         Public ReadOnly Property ItemCheckBoxVisible As Boolean
@@ -832,8 +826,7 @@ Partial Public Class SelectableRingObjectsTree
         Public Sub New(primingPoint As PrimingPoint, ring As RingEntity, isMetric As Boolean, stageId As Integer)
             _prime = primingPoint
             Text = String.Format("{0} {1}", stageId, primingPoint.Primer?.ID)
-            Cells(0).CheckBoxStyle = DevComponents.DotNetBar.eCheckBoxStyle.CheckBox
-            Cells(0).CheckBoxVisible = True
+            AddCheckBoxCell(Me, True)
         End Sub
 
         Public ReadOnly Property PrimingPoint As PrimingPoint

@@ -52,7 +52,7 @@ Public Class SelectableRingsStopesTree
     Private _CollapseNonActiveScenariosAndStopes As Boolean
     Private _AllowSelectionOfAllRings As Boolean
     Private _ShowCheckBoxes As Boolean
-    Private _ShowRingCheckBoxes As Boolean
+    Private _ShowRingCheckBoxes As Boolean = True
     Private _ShowRingSetCheckBoxes As Boolean
     Private _ShowBlastCheckBoxes As Boolean
     Private _showCheckBoxesWhenRingHasNoHoles As Boolean
@@ -798,6 +798,16 @@ Public Class SelectableRingsStopesTree
 
 #End Region 'CreateSelectableTreeColumns
 
+    ''' <summary>
+    ''' Adds a row's check box: the cell of the check-box column (the second), where the tree reads and sets the
+    ''' row's check state.
+    ''' </summary>
+    Friend Shared Function AddCheckBoxCell(node As Node, visible As Boolean) As Cell
+        Dim cell As New Cell() With {.CheckBoxStyle = eCheckBoxStyle.CheckBox, .CheckBoxVisible = visible, .CheckBoxThreeState = visible, .Editable = False}
+        node.Cells.Add(cell)
+        Return cell
+    End Function
+
 #End Region 'Methods
 
 #Region "Nested type: AfterScenarioNodeEventArgs"
@@ -852,6 +862,7 @@ Public Class SelectableRingsStopesTree
         Public Sub New(scenario As Scenario)
             Me.Scenario = scenario
             Text = scenario.ID
+            AddCheckBoxCell(Me, True)
             Expand()
         End Sub
 
@@ -874,8 +885,7 @@ Public Class SelectableRingsStopesTree
         Public Sub New(stope As RingSet, showCheckBox As Boolean)
             Me.Stope = stope
             Text = stope.ID
-            Cells(0).CheckBoxVisible = showCheckBox
-            Cells(0).CheckBoxStyle = eCheckBoxStyle.CheckBox
+            AddCheckBoxCell(Me, showCheckBox)
             Expand()
         End Sub
 
@@ -921,7 +931,7 @@ Public Class SelectableRingsStopesTree
             _IsMetric = isMetric
             _ring_excluded_from_selection = excludeFromSelection
             _allow_locked_ring_selection = allowLockedRingSelection
-            _ring_cell = Cells(0)
+            _ring_cell = AddCheckBoxCell(Me, False)
             Text = ring.Id
             If markEditedRings Then
                 _ring_cell_status = New Cell()
@@ -1034,7 +1044,7 @@ Public Class SelectableRingsStopesTree
         Public Sub New(blast As Blast, isMetric As Boolean, showCheckBox As Boolean, excludeFromSelection As Boolean, showCheckBoxWhenBlastHasNoCharges As Boolean)
             _blast = blast
             _IsMetric = isMetric
-            _blastCell = Cells(0)
+            _blastCell = AddCheckBoxCell(Me, False)
             Text = blast.Id
             Image = My.Resources.blast_16x16
             SetCheckbox(showCheckBox AndAlso Not excludeFromSelection AndAlso (showCheckBoxWhenBlastHasNoCharges OrElse blast.RingEntities.Count > 0))

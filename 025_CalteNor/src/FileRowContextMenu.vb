@@ -39,6 +39,17 @@ Public Class FileRowContextMenu
 
 #Region "Methods"
 
+    ''' <summary>The menu of a file row: Open, Open File Location and Remove Item from List, each raising its event.</summary>
+    Public Sub New()
+        Open = New ButtonItem("Open", "Open")
+        OpenFileLocation = New ButtonItem("OpenFileLocation", My.Resources.Strings.str_Open_File_Location)
+        RemoveFile = New ButtonItem("RemoveFile", My.Resources.Strings.str_Remove_Item_from_List)
+        AddHandler Open.Click, AddressOf Open_Click
+        AddHandler OpenFileLocation.Click, AddressOf OpenFileLocation_Click
+        AddHandler RemoveFile.Click, AddressOf RemoveFile_Click
+        SubItems.AddRange({Open, OpenFileLocation, RemoveFile})
+    End Sub
+
     ''' <summary>
     ''' When no panel is given, nothing is enabled, disabled or shown.
     ''' </summary>

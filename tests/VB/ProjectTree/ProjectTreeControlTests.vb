@@ -247,6 +247,15 @@ Namespace ProjectTree
             End Using
         End Sub
 
+        <Fact>
+        Public Sub ARowWithNoEntityShowsJustItsPrefix()
+            Assert.Equal("Rig.R1", New GenericProjectTreeNode(Of DrillRig)("Rig", New DrillRig() With {.ID = "R1"}, False).Text)
+            Assert.Equal("Rig", New GenericProjectTreeNode(Of DrillRig)("Rig", Nothing, False).Text)
+            ' A prefix that is empty (a hidden string) leaves the entity's ID, or nothing.
+            Assert.Equal("R1", New GenericProjectTreeNode(Of DrillRig)("", New DrillRig() With {.ID = "R1"}, False).Text)
+            Assert.Equal("", New GenericProjectTreeNode(Of DrillRig)("", Nothing, False).Text)
+        End Sub
+
     End Class
 
 End Namespace

@@ -26,7 +26,7 @@ Namespace ProjectTree.NodeClass
 			Get
 				' With a prefix "Rig" and ID "7" the text is "Rig.7". With no entity or ID it is
 				' just "Rig".
-				If String.IsNullOrWhiteSpace(_prefix) Then
+				If String.IsNullOrWhiteSpace(_prefix) AndAlso _nodeObject IsNot Nothing Then
 					Return _nodeObject.ID
 				Else
 					If _nodeObject IsNot Nothing AndAlso _nodeObject.ID IsNot Nothing Then

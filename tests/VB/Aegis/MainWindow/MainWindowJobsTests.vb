@@ -28,7 +28,7 @@ Namespace Aegis.MainWindow
         ''' Shows the window as the start does (ad.Main.Main2): the database loaded and given to it first. A fault in its
         ''' Load (which Mono hands to ThreadException, leaving the window without its views) fails the test.
         ''' </summary>
-        Private Shared Sub ShowAsStarted(main As Global.Aegis.Main, settings As Global.Aegis.GlobalSettings)
+        Friend Shared Sub ShowAsStarted(main As Global.Aegis.Main, settings As Global.Aegis.GlobalSettings)
             main.FlatFileRepository = New Global.UUBase.Data.Core.Files.CompressedFlatFileRepositoryService(Global.Aegis.ProjectConstants.DefaultDatabasePath)
             main.FlatFileRepository.Load()
             settings.ActiveRepository = main.FlatFileRepository
@@ -49,7 +49,7 @@ Namespace Aegis.MainWindow
             Return mesh
         End Function
 
-        Private Shared Function RibbonItem(main As Global.Aegis.Main, name As String) As BaseItem
+        Friend Shared Function RibbonItem(main As Global.Aegis.Main, name As String) As BaseItem
             Dim ribbon = DirectCast(main.Controls.Find("Ribbon1", False).Single(), RibbonControl)
             For Each ribbonTab In ribbon.Items.OfType(Of RibbonTabItem)()
                 Dim found = MainWindowTests.Find(ribbonTab.Panel.Controls.OfType(Of RibbonBar)().SelectMany(Function(b) b.Items.Cast(Of BaseItem)()), name)

@@ -82,10 +82,15 @@ Namespace Aegis.MainWindow
         End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot Main).ToList()
+            Close(Main)
+        End Sub
+
+        ''' <summary>Closes the windows left open over the main window, then the main window.</summary>
+        Friend Shared Sub Close(main As Global.Aegis.Main)
+            For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot main).ToList()
                 f.Close()
             Next
-            Main.Dispose()
+            main.Dispose()
         End Sub
 
     End Class
