@@ -69,7 +69,7 @@ Namespace Aegis.ImportExport
         ''' <summary>The save dialog answered as the user does: the file type picked, the file's path typed, Save pressed.</summary>
         Private Shared Sub Save(dialog As Form, fileType As String, file As String)
             Dim boxes = dialog.Controls.OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox)).ToList()
-            Dim types = boxes.Single(Function(c) c.Items.Count > 0)
+            Dim types = boxes.Single(Function(c) c.Items.Cast(Of Object)().Any(Function(t) t.ToString().Contains(fileType)))
             types.SelectedIndex = types.Items.Cast(Of Object)().ToList().FindIndex(Function(t) t.ToString().Contains(fileType))
             boxes.Single(Function(c) c IsNot types).Text = file
             dialog.Controls.OfType(Of Button)().Single(Function(b) b.Text = "Save").PerformClick()
