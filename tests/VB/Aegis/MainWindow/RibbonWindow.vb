@@ -28,8 +28,6 @@ Namespace Aegis.MainWindow
             Rig = Main.FlatFileRepository.DrillRigs.Items(0)
 
             Dim project = Settings.CreateDefaultProject()
-            project.SequencingParameters = New Global.UUBase.RingGeneration.SequencingParameters()
-            project.TimingParameters = New Global.UUBase.RingGeneration.TimingParameters()
             Mesh = New Global.Aegis.AegisMesh(Global.UUBase.Common.Math.Geometry.Mesh.CreateBox(New Point3(-5, -5, -5), New Point3(10, 10, 15)), Color.Gray, "Stope") With {.Type = Global.Aegis.AegisMesh.MeshType.Void}
             project.CADMeshes.Add(Mesh)
             RingSet = New Global.Aegis.RingSet("Stope 1", Global.Aegis.RingSet.SourceType.Generated, referenceLine:=New Global.Aegis.AegisPath({New Point3(0, -1, 0), New Point3(0, 10, 0)}, Color.Black, "Drive", ""), drill:=Rig)
