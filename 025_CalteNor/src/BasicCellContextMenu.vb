@@ -36,14 +36,10 @@ Public Class BasicCellContextMenu
 
     ''' <summary>The menu's copy, cut, paste and clear items, each raising its event.</summary>
     Public Sub New()
-        _cellCopy = New ButtonItem("cellCopy", My.Resources.Strings.str_Copy)
-        _cellCut = New ButtonItem("cellCut", My.Resources.Strings.str_Cut)
-        _cellPaste = New ButtonItem("cellPaste", My.Resources.Strings.str_Paste)
-        _cellClear = New ButtonItem("cellClear", My.Resources.Strings.str_Clear)
-        AddHandler _cellCopy.Click, AddressOf OnCopyClick
-        AddHandler _cellCut.Click, AddressOf OnCutClick
-        AddHandler _cellPaste.Click, AddressOf OnPasteClick
-        AddHandler _cellClear.Click, AddressOf OnClearClick
+        _cellCopy = MenuEntry(My.Resources.Strings.str_Copy, AddressOf OnCopyClick)
+        _cellCut = MenuEntry(My.Resources.Strings.str_Cut, AddressOf OnCutClick)
+        _cellPaste = MenuEntry(My.Resources.Strings.str_Paste, AddressOf OnPasteClick)
+        _cellClear = MenuEntry(My.Resources.Strings.str_Clear, AddressOf OnClearClick)
         SubItems.AddRange(New BaseItem() {_cellCopy, _cellCut, _cellPaste, _cellClear})
     End Sub
 
