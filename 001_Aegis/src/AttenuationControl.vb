@@ -439,17 +439,21 @@ Partial Public Class AttenuationControl
     ''' <summary>The calculator this control shows; created on first use, with its change handlers.</summary>
     Public ReadOnly Property Controller As AttenuationController
         Get
-            If _controller Is Nothing Then
-                _controller = New AttenuationController
-                AddHandler _controller.PropertyChanged, AddressOf HandleControllerPropertyChanged
-                AddHandler _controller.PropertyChanged, AddressOf AttenuationControl_ControllerPropertyChanged
-            End If
+            If _controller Is Nothing Then Attach(New AttenuationController)
             Return DirectCast(_controller, AttenuationController)
         End Get
     End Property
 
-    Public Sub New(globalSettings As GlobalSettings)
+    Private Sub Attach(controller As AttenuationController)
+        _controller = controller
+        AddHandler controller.PropertyChanged, AddressOf HandleControllerPropertyChanged
+        AddHandler controller.PropertyChanged, AddressOf AttenuationControl_ControllerPropertyChanged
+    End Sub
+
+    ''' <summary>The attenuation calculator; a saved one (a workbook opened) is shown on its own controller.</summary>
+    Public Sub New(globalSettings As GlobalSettings, Optional controller As AttenuationController = Nothing)
         MyBase.New(globalSettings)
+        If controller IsNot Nothing Then Attach(controller)
         InitializeComponent()
 
         If _global IsNot Nothing AndAlso _global.ActiveRepository IsNot Nothing Then

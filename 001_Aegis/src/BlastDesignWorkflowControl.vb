@@ -12,16 +12,18 @@ Public Class BlastDesignWorkflowControl
     Private ReadOnly _reflectionStep As ReflectionViewControl
     Private ReadOnly _resultsGrid As New WorkflowResultsGrid With {.Dock = DockStyle.Fill}
 
-    Public Sub New(globalSettings As GlobalSettings, title As String)
+    ''' <summary>A new workflow, or a saved one (a workbook opened) with its steps' controllers.</summary>
+    Public Sub New(globalSettings As GlobalSettings, title As String, Optional savedWorkflow As BlastDesignWorkflowController = Nothing)
         MyBase.New()
         Me.GlobalSettings = globalSettings
         Me.Text = title
         Me.Name = title
 
+        If savedWorkflow IsNot Nothing Then _breakStep.Attach(savedWorkflow.BreakStepController)
         _breakStep.GlobalSettings = globalSettings
-        _reflectionStep = New ReflectionViewControl(globalSettings) With {.Dock = DockStyle.Fill}
+        _reflectionStep = New ReflectionViewControl(globalSettings, savedWorkflow?.ReflectionController) With {.Dock = DockStyle.Fill}
 
-        Workflow = New BlastDesignWorkflowController(title, Nothing, _breakStep.Controller, _reflectionStep.Controller)
+        Workflow = If(savedWorkflow, New BlastDesignWorkflowController(title, Nothing, _breakStep.Controller, _reflectionStep.Controller))
         _resultsGrid.Workflow = Workflow
 
         AddPage(My.Resources.UI_Strings.str_Radial_Break, _breakStep)

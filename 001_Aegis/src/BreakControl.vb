@@ -11,13 +11,15 @@ Partial Public Class BreakControl
         Get
             ' The controller is created on first access, and CalculationsUpdated is subscribed
             ' only here, once per controller instance.
-            If _controller Is Nothing Then
-                _controller = New BreakController
-                AddHandler DirectCast(_controller, BreakController).CalculationsUpdated, AddressOf OnCalculationsUpdated
-            End If
+            If _controller Is Nothing Then Attach(New BreakController)
             Return DirectCast(_controller, BreakController)
         End Get
     End Property
+
+    Private Sub Attach(controller As BreakController)
+        _controller = controller
+        AddHandler controller.CalculationsUpdated, AddressOf OnCalculationsUpdated
+    End Sub
 
     ''' <summary>
     ''' Overloads hides the base property, so only callers holding a BreakControl reach this setter;
@@ -111,10 +113,11 @@ Partial Public Class BreakControl
     ''' <summary>
     ''' The radial break calculator of the workbook (start screen): the settings fill the explosive
     ''' and rock pickers and the units, the inputs are bound to a new BreakController and its first
-    ''' calculation is shown.
+    ''' calculation is shown. A saved calculator (a workbook opened) is shown on its own controller.
     ''' </summary>
-    Public Sub New(globalSettings As GlobalSettings)
+    Public Sub New(globalSettings As GlobalSettings, Optional controller As BreakController = Nothing)
         MyBase.New()
+        If controller IsNot Nothing Then Attach(controller)
         InitializeComponent()
         AddHandler btn_show_additional_values.CheckedChanged, AddressOf OnShowRockStrengths
         AddHandler btn_options.MetricUnitsClick, AddressOf DataUnitsChanged

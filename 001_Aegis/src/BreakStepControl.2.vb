@@ -8,20 +8,22 @@ Partial Public Class BreakStepControl
     Inherits Aegis.ControlledControl
 
     ''' <summary>
-    ''' The controller is created on first access, and its CalculationsUpdated handler is attached
-    ''' once, at creation.
+    ''' The controller is created on first access unless one was attached, and its CalculationsUpdated
+    ''' handler is attached once, when it is taken.
     ''' </summary>
     Public ReadOnly Property Controller As BreakStepController
         Get
-            If _controller Is Nothing Then
-                _controller = New BreakStepController
-
-                AddHandler DirectCast(_controller, BreakStepController).CalculationsUpdated, AddressOf OnCalculationsUpdated
-            End If
+            If _controller Is Nothing Then Attach(New BreakStepController)
 
             Return DirectCast(_controller, BreakStepController)
         End Get
     End Property
+
+    ''' <summary>The step shown on a saved controller (a workbook opened); attached before the settings are set.</summary>
+    Friend Sub Attach(controller As BreakStepController)
+        _controller = controller
+        AddHandler controller.CalculationsUpdated, AddressOf OnCalculationsUpdated
+    End Sub
 
     Public Overloads Property GlobalSettings As GlobalSettings
         Get

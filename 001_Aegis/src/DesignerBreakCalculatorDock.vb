@@ -30,6 +30,7 @@ Public Class DesignerBreakCalculatorDock
         _startScreen.RecentlyOpenedWorkbookGrid1.GlobalSettings = globalSettings
         _startScreen.RecentlyOpenedWorkbookGrid1.RecentWorkbooks = New BindingList(Of BreakFileHeader)(RecentWorkbooks(globalSettings))
         AddHandler _startScreen.ControlOpened, AddressOf OpenCalculator
+        AddHandler _startScreen.WorkbookOpened, AddressOf OpenWorkbook
         AddPage(My.Resources.UI_Strings.str_Break_Workbook_Start, _startScreen)
         Controls.Add(_pages)
     End Sub
@@ -65,6 +66,32 @@ Public Class DesignerBreakCalculatorDock
         control.Dock = DockStyle.Fill
         AddPage(If(String.IsNullOrEmpty(control.Text), control.Name, control.Text), control)
     End Sub
+
+    ''' <summary>A recent workbook picked on the start screen: each of its calculators opens on a page of its own.</summary>
+    Private Sub OpenWorkbook(sender As Object, e As OpenWorkbookEventArgs)
+        Dim package = UUBase.Common.Serialization.JSONHelper.DeserializeFromFile(Of Serialization.BreakWorkbookDP)(e.WorkbookToOpen, Serialization.SerializationBinder.SerializationSettings())
+        For Each controller In Serialization.BreakWorkbookDP.LoadFromDataPackage(package).Controllers
+            OpenCalculator(CalculatorView(controller))
+        Next
+    End Sub
+
+    ''' <summary>The calculator's view on a saved controller, of the six kinds a workbook holds (BreakWorkbookDP).</summary>
+    Private Function CalculatorView(controller As AbstractBaseController) As Control
+        Select Case True
+            Case TypeOf controller Is BlastDesignWorkflowController
+                Return New BlastDesignWorkflowControl(_global, controller.Name, DirectCast(controller, BlastDesignWorkflowController))
+            Case TypeOf controller Is BreakController
+                Return New BreakControl(_global, DirectCast(controller, BreakController))
+            Case TypeOf controller Is ReflectionController
+                Return New ReflectionCalculatorView(_global, DirectCast(controller, ReflectionController))
+            Case TypeOf controller Is AttenuationController
+                Return New AttenuationControl(_global, DirectCast(controller, AttenuationController))
+            Case TypeOf controller Is OverlapCalculatorController
+                Return New OverlapCalculatorView(_global, DirectCast(controller, OverlapCalculatorController))
+            Case Else
+                Return New UnitChargeCalculatorView(_global, DirectCast(controller, UnitChargeLengthController))
+        End Select
+    End Function
 
     Private Sub AddPage(title As String, content As Control)
         Dim page As New TabPage(title)

@@ -6,7 +6,7 @@
 Public Class OverlapCalculatorView
     Inherits UserControl
 
-    Private ReadOnly _controller As New OverlapCalculatorController()
+    Private ReadOnly _controller As OverlapCalculatorController
     Private ReadOnly _global As GlobalSettings
     Private ReadOnly _figure As New CircleOverlapFigure With {.Dock = DockStyle.Fill}
     Private ReadOnly _radius As New TextBox
@@ -18,8 +18,10 @@ Public Class OverlapCalculatorView
     Private ReadOnly _calculateBurdenOverlap As New CheckBox With {.Text = My.Resources.UI_Strings.str_Overlap_Calculate, .AutoSize = True}
     Private ReadOnly _staggered As New CheckBox With {.Text = My.Resources.UI_Strings.str_Overlap_Staggered, .AutoSize = True, .Enabled = False}
 
-    Public Sub New(globalSettings As GlobalSettings)
+    ''' <summary>A new calculator, or a saved one (a workbook opened).</summary>
+    Public Sub New(globalSettings As GlobalSettings, Optional controller As OverlapCalculatorController = Nothing)
         _global = globalSettings
+        _controller = If(controller, New OverlapCalculatorController())
         Text = OverlapCalculatorController.Title
         Name = "OverlapCalculatorView"
         Dim table As New TableLayoutPanel With {.Dock = DockStyle.Left, .Width = 300, .ColumnCount = 3, .AutoSize = True}

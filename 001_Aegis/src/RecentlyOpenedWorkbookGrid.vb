@@ -130,7 +130,7 @@ Public Class RecentlyOpenedWorkbookGrid
             .HeaderText = My.Resources.UI_Strings.str_Workbook,
             .AllowEdit = False,
             .ReadOnly = True,
-            .DataPropertyName = Width.GetType.Name,
+            .DataPropertyName = BreakFileHeader.PI_FILE_NAME,
             .DataType = GetType(String),
             .EnableHeaderMarkup = True,
             .EditorType = GetType(DevComponents.DotNetBar.SuperGrid.GridTextBoxXEditControl)
@@ -140,7 +140,7 @@ Public Class RecentlyOpenedWorkbookGrid
             .HeaderText = My.Resources.UI_Strings.str_Created_By,
             .AllowEdit = False,
             .ReadOnly = True,
-            .DataPropertyName = Width.GetType.Name,
+            .DataPropertyName = BreakFileHeader.PI_OWNER,
             .DataType = GetType(String),
             .EnableHeaderMarkup = True,
             .EditorType = GetType(DevComponents.DotNetBar.SuperGrid.GridTextBoxXEditControl)
@@ -150,7 +150,7 @@ Public Class RecentlyOpenedWorkbookGrid
             .HeaderText = My.Resources.UI_Strings.str_Last_Opened,
             .AllowEdit = False,
             .ReadOnly = True,
-            .DataPropertyName = Width.GetType.Name,
+            .DataPropertyName = BreakFileHeader.PI_LAST_OPENED,
             .DataType = GetType(String),
             .EnableHeaderMarkup = True,
             .EditorType = GetType(DevComponents.DotNetBar.SuperGrid.GridDateTimePickerEditControl)
@@ -160,7 +160,7 @@ Public Class RecentlyOpenedWorkbookGrid
             .HeaderText = My.Resources.UI_Strings.str_Last_Modified,
             .AllowEdit = False,
             .ReadOnly = True,
-            .DataPropertyName = Width.GetType.Name,
+            .DataPropertyName = BreakFileHeader.PI_LAST_MODIFIED,
             .DataType = GetType(String),
             .EnableHeaderMarkup = True,
             .EditorType = GetType(DevComponents.DotNetBar.SuperGrid.GridDateTimePickerEditControl)
@@ -171,7 +171,7 @@ Public Class RecentlyOpenedWorkbookGrid
             .HeaderText = My.Resources.UI_Strings.str_Created,
             .AllowEdit = False,
             .ReadOnly = True,
-            .DataPropertyName = Width.GetType.Name,
+            .DataPropertyName = BreakFileHeader.PI_CREATED_DATE,
             .DataType = GetType(String),
             .EnableHeaderMarkup = True,
             .EditorType = GetType(DevComponents.DotNetBar.SuperGrid.GridDateTimePickerEditControl)
@@ -181,7 +181,7 @@ Public Class RecentlyOpenedWorkbookGrid
             .HeaderText = My.Resources.UI_Strings.str_Location,
             .AllowEdit = False,
             .ReadOnly = True,
-            .DataPropertyName = Width.GetType.Name,
+            .DataPropertyName = BreakFileHeader.PI_FULL_PATH,
             .DataType = GetType(String),
             .EnableHeaderMarkup = True,
             .EditorType = GetType(DevComponents.DotNetBar.SuperGrid.GridTextBoxXEditControl)

@@ -6,17 +6,19 @@ Partial Public Class ReflectionCalculatorView
     ''' </summary>
     Public ReadOnly Property Controller As ReflectionController
         Get
-            If _controller Is Nothing Then
-                _controller = New ReflectionController()
-                ' Handlers are attached only when the controller is created, so reading this
-                ' property again never subscribes twice.
-                AddHandler DirectCast(_controller, ReflectionController).CalculationsUpdated, AddressOf OnModelChanged
-                AddHandler DirectCast(_controller, ReflectionController).PropertyChanged, AddressOf Controller_PropertyChanged
-            End If
+            ' Handlers are attached only when a controller is taken, so reading this
+            ' property again never subscribes twice.
+            If _controller Is Nothing Then Attach(New ReflectionController())
 
             Return DirectCast(_controller, ReflectionController)
         End Get
     End Property
+
+    Private Sub Attach(controller As ReflectionController)
+        _controller = controller
+        AddHandler controller.CalculationsUpdated, AddressOf OnModelChanged
+        AddHandler controller.PropertyChanged, AddressOf Controller_PropertyChanged
+    End Sub
 
     Private Sub InitializeView()
         InitializeLayout()

@@ -1,9 +1,13 @@
 Partial Public Class ReflectionCalculatorView
     Inherits ControlledControl
 
-    ''' <summary>The break workbook's reflection calculator, on the program's database and display units.</summary>
-    Public Sub New(globalSettings As GlobalSettings)
+    ''' <summary>
+    ''' The break workbook's reflection calculator, on the program's database and display units; a saved one (a
+    ''' workbook opened) on its own controller.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, Optional controller As ReflectionController = Nothing)
         MyBase.New(globalSettings)
+        If controller IsNot Nothing Then Attach(controller)
         InitializeComponent()
         InitializeView()
         InitializeUnitInputs()

@@ -3,10 +3,12 @@ Partial Public Class ReflectionViewControl
 
     ''' <summary>
     ''' The reflection (stress distribution) calculator the start screen opens. The layout is built
-    ''' first; setting the settings then fills the scaling combo and the unit inputs.
+    ''' first; setting the settings then fills the scaling combo and the unit inputs. A saved step (a workbook
+    ''' opened) is shown on its own controller.
     ''' </summary>
-    Public Sub New(globalSettings As GlobalSettings)
+    Public Sub New(globalSettings As GlobalSettings, Optional controller As ReflectionViewController = Nothing)
         MyBase.New()
+        If controller IsNot Nothing Then Attach(controller)
         InitializeComponent()
         Me.GlobalSettings = globalSettings
 

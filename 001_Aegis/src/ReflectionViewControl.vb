@@ -13,18 +13,17 @@ Partial Public Class ReflectionViewControl
     Public Overloads ReadOnly Property Controller As ReflectionViewController
         Get
             ' The controller is created lazily on first read. The CalculationsUpdated handler is
-            ' attached only on this creation path, so a controller created here is subscribed
-            ' exactly once.
-            If _controller Is Nothing Then
-                _controller = New ReflectionViewController()
-                ' DirectCast is needed because the field has a broader type than
-                ' ReflectionViewController, which is the type that raises CalculationsUpdated.
-                AddHandler DirectCast(_controller, ReflectionViewController).CalculationsUpdated, AddressOf OnCalculationsUpdated
-            End If
+            ' attached only when a controller is taken, so each is subscribed exactly once.
+            If _controller Is Nothing Then Attach(New ReflectionViewController())
 
             Return _controller
         End Get
     End Property
+
+    Private Sub Attach(controller As ReflectionViewController)
+        _controller = controller
+        AddHandler controller.CalculationsUpdated, AddressOf OnCalculationsUpdated
+    End Sub
 
     Public Overloads Property GlobalSettings() As GlobalSettings
         Get

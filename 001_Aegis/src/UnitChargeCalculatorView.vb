@@ -28,19 +28,25 @@ Partial Public Class UnitChargeCalculatorView
     Public ReadOnly Property Controller As UnitChargeLengthController
         Get
             ' The controller is created lazily on first access. Because the handler is attached
-            ' only inside this branch, CalculationsUpdated is subscribed exactly once for each
+            ' only when a controller is taken, CalculationsUpdated is subscribed exactly once for each
             ' controller instance.
-            If _controller Is Nothing Then
-                _controller = New UnitChargeLengthController
-                AddHandler DirectCast(_controller, UnitChargeLengthController).CalculationsUpdated, AddressOf CalculationsUpdated
-            End If
+            If _controller Is Nothing Then Attach(New UnitChargeLengthController)
             Return _controller
         End Get
     End Property
 
-    ''' <summary>The unit charge calculator on the workbook's page: units, lists, events and bindings set up.</summary>
-    Public Sub New(globalSettings As GlobalSettings)
+    Private Sub Attach(controller As UnitChargeLengthController)
+        _controller = controller
+        AddHandler controller.CalculationsUpdated, AddressOf CalculationsUpdated
+    End Sub
+
+    ''' <summary>
+    ''' The unit charge calculator on the workbook's page: units, lists, events and bindings set up; a saved one
+    ''' (a workbook opened) on its own controller.
+    ''' </summary>
+    Public Sub New(globalSettings As GlobalSettings, Optional controller As UnitChargeLengthController = Nothing)
         MyBase.New(globalSettings)
+        If controller IsNot Nothing Then Attach(controller)
         InitializeComponent()
         ResetUnits()
         WireUpControls()

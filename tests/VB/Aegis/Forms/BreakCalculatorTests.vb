@@ -48,6 +48,39 @@ Namespace Aegis.Forms
             End Using
         End Sub
 
+        ''' <summary>
+        ''' A recent workbook picked on the break workbook's start screen (a double click on its row) opens each of its
+        ''' calculators on a page of its own, on its saved values. The workbook and the settings' recent list come from
+        ''' elsewhere: nothing in this program writes a workbook or adds one to the list (README).
+        ''' </summary>
+        <Fact>
+        Public Sub RecentWorkbookOpensItsCalculatorsOnTheirSavedValues()
+            Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+            Dim saved As New Global.Aegis.BreakWorkbook() With {.CurrentWorkbookFileHeader = New Global.Aegis.BreakFileHeader()}
+            saved.AddController(New Global.Aegis.OverlapCalculatorController(1.2, 2.0, 0, False, 1.5, 0, False, "", "Overlap"))
+            saved.AddController(New Global.Aegis.UnitChargeLengthController() With {.HoleDiameter = 0.102})
+            Global.UUBase.Common.Serialization.JSONHelper.SerializeToFile(Global.Aegis.Serialization.BreakWorkbookDP.GetDataPackage(saved), file, Global.Aegis.Serialization.SerializationBinder.SerializationSettings())
+            Using window As New MainWindow.RibbonWindow()
+                Dim header As New Global.Aegis.BreakFileHeader("Pattern", "driller", Date.Today, Date.Today, Date.Today, file)
+                window.Settings.RecentCalculators = Global.UUBase.Common.Serialization.JSONHelper.Serialize(New Global.Aegis.DesignerBreakCalculatorDock.FileHeaderSavePackage(New List(Of Global.Aegis.BreakFileHeader) From {header}), Global.UUBase.Common.Serialization.JSONHelper.DefaultJSONSerializationSettingsDefaultAndNullValues())
+                Dim workbook = window.Click(Of Global.Aegis.DesignerBreakCalculatorDock)("btn_break_workbook")
+                Dim recent = workbook.StartScreen.Controls.Find("RecentlyOpenedWorkbookGrid1", True).Single()
+                Dim grid = recent.Controls.OfType(Of Global.CalteNor.StromaGrid)().Single().GridControl
+                Dim row = grid.PrimaryGrid.Rows.Cast(Of DevComponents.DotNetBar.SuperGrid.GridRow)().Single()
+                Assert.Equal({"Pattern", "driller"}, row.Cells.Cast(Of DevComponents.DotNetBar.SuperGrid.GridCell)().Take(2).Select(Function(c) c.Value))
+                Dim y = Enumerable.Range(0, grid.Height).First(Function(v) TypeOf grid.GetElementAt(20, v) Is DevComponents.DotNetBar.SuperGrid.GridCell)
+                Dim click As New MouseEventArgs(MouseButtons.Left, 2, 20, y, 0)
+                For Each handler In {"OnMouseDown", "OnMouseDoubleClick"}
+                    grid.GetType().GetMethod(handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {GetType(MouseEventArgs)}, Nothing).Invoke(grid, {click})
+                Next
+
+                Dim overlap = workbook.Pages(1).Controls.OfType(Of Global.Aegis.OverlapCalculatorView)().Single()
+                Assert.Equal(1.5, overlap.Controller.Burden)
+                Dim unitCharge = workbook.Pages(2).Controls.OfType(Of Global.Aegis.UnitChargeCalculatorView)().Single()
+                Assert.Equal(0.102, unitCharge.Controller.HoleDiameter)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
