@@ -19,6 +19,16 @@ Public Class CustomVariablesControl
     ''' </summary>
     Public RowsInErrors As Boolean
 
+    ''' <summary>
+    ''' The grid shows Variables, an empty list until SetupVariables copies a scenario's variables in.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+        Variables = New BindingList(Of CustomVariable)(New List(Of CustomVariable)(DEFAULT_NUM_BINDING_LIST))
+        VariablesGrid_Init()
+        RefreshItems()
+    End Sub
+
     Private Sub VariablesGrid_Init()
         ' Name and DataPropertyName serve as lookup keys for the name cell colouring and for
         ' clipboard import; keep them in step with those lookups.
@@ -31,7 +41,7 @@ Public Class CustomVariablesControl
             .DataType = GetType(String),
             .EnableHeaderMarkup = True,
             .FilterEditType = FilterEditType.Default,
-            .DataPropertyName = "mColumnName"
+            .DataPropertyName = NameOf(CustomVariable.Name)
         }
         Dim valueColumn = New GridColumn() With {
             .AutoSizeMode = ColumnAutoSizeMode.ColumnHeader,
@@ -42,7 +52,7 @@ Public Class CustomVariablesControl
             .DataType = GetType(String),
             .EnableHeaderMarkup = True,
             .FilterEditType = FilterEditType.Default,
-            .DataPropertyName = "mColumnValue"
+            .DataPropertyName = NameOf(CustomVariable.Value)
         }
 
         nameColumn.CellStyles.Default.Margin.Left = 5
@@ -308,9 +318,9 @@ Public Class CustomVariablesControl
         ' match column order. A column that is not found leaves its index at 0.
         For Each column As GridColumn In VariablesGrid.PrimaryGrid.Columns
             Select Case column.DataPropertyName
-                Case "mColumnName"
+                Case NameOf(CustomVariable.Name)
                     varNameColumnIndex = column.ColumnIndex
-                Case "mColumnValue"
+                Case NameOf(CustomVariable.Value)
                     varValueColumnIndex = column.ColumnIndex
             End Select
         Next

@@ -2370,6 +2370,7 @@ Partial Class Main
         '
         Me.ProjectTreeControl.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ProjectTreeControl.Name = "ProjectTreeControl"
+        Me.ProjectTreeControl.ShowProjectRoot = True
         Me.ProjectTreeControl.TabIndex = 47
         '
         'CadViewport

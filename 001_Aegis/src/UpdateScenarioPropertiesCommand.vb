@@ -7,8 +7,13 @@ Public Class UpdateScenarioPropertiesCommand
     Private ReadOnly scenario As Scenario
     Private owningProject As Project
 
+    ''' <summary>
+    ''' The scenario's values are backed up at once: its properties window compares them with the scenario before
+    ''' anything has run.
+    ''' </summary>
     Public Sub New(scenario As Scenario)
         Me.scenario = scenario
+        InternalBackup()
     End Sub
 
     Public Property UpdatedScenarioName As String
