@@ -127,9 +127,9 @@ Public Class MoveRings
                 _isCancelling = False
                 If _command IsNot Nothing AndAlso _command.Status = UUBase.AbstractUndoableCommand.CommandStatus.Executed Then
 
-                    ' The move is undone only on Yes and when the command can still undo;
+                    ' The move is undone only on Discard and when the command can still undo;
                     ' otherwise the close is cancelled and the dialog stays open.
-                    If CustomMessageBox.ShowDiscardChangesDialog(Me, Localizable.Dialogs.str_Move_Rings).Result = calmeZo.UI.Controls.Modules.ButtonPressed.Yes AndAlso _command.CanUndo() Then
+                    If CustomMessageBox.ShowDiscardChangesDialog(Me, Localizable.Dialogs.str_Move_Rings).Result = calmeZo.UI.Controls.Modules.ButtonPressed.Discard AndAlso _command.CanUndo() Then
                         _command.Undo()
                     Else
                         e.Cancel = True

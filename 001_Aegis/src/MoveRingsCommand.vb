@@ -12,6 +12,11 @@ Public Class MoveRingsCommand
     ''' Keeps each ring's ring set at backup time, so undo can detect rings that were reassigned.
     ''' </summary>
     Private _ringSetBackups As Dictionary(Of RingEntity, RingSet)
+    ''' <summary>
+    ''' Each ring's place along its reference line at backup time: the move changes only that, which
+    ''' the ring's own backup (its plane and holes) doesn't hold, so undo puts it back from here.
+    ''' </summary>
+    Private _lineParameterBackups As Dictionary(Of RingEntity, Double)
 
     Private ReadOnly _direction As MeasureFrom
     Private ReadOnly _deltaDistance As Double
@@ -33,6 +38,7 @@ Public Class MoveRingsCommand
         _backups = New List(Of RingEntityBackup)
 
         _ringSetBackups = New Dictionary(Of RingEntity, RingSet)
+        _lineParameterBackups = _selectedRings.ToDictionary(Function(ringEntity) ringEntity, Function(ringEntity) ringEntity.ReferenceLineParameter)
         For Each ringEntity In _selectedRings
             _ringSetBackups.Add(ringEntity, ringEntity.RingSet)
 
@@ -88,6 +94,7 @@ Public Class MoveRingsCommand
         If Me._backups IsNot Nothing Then
             For Each backup In Me._backups
                 backup.Restore()
+                backup.RingEntity.ReferenceLineParameter = _lineParameterBackups(backup.RingEntity)
                 backup.RingEntity.notifyGeometryChange()
             Next
         End If

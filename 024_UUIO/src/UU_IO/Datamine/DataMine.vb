@@ -17,7 +17,7 @@ Public Class DatamineHole
     Public Property Pivot As HolePoint
     Public Property Comments As String
     Public Property BreakThrough As Boolean
-    Public Property Charges As ICollection(Of DeswikCharge)
+    Public Property Charges As ICollection(Of DeswikCharge) = New List(Of DeswikCharge)
     Public Property Radius As Double
 
     ''' <summary>
