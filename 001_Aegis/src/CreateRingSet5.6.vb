@@ -96,7 +96,22 @@ Partial Public Class CreateRingSet5
         If _cancellationTokenSource IsNot Nothing Then
             _cancellationTokenSource.Cancel()
         End If
-        ' The set the last generation previewed (or made) leaves the scenario; the new one is previewed afresh.
+        dropPreview()
+        Dim dialogueContext = SynchronizationContext.Current
+        _cancellationTokenSource = New CancellationTokenSource()
+        Me.okButton.Enabled = False
+        ClearOutputText()
+        PostNotification(My.Resources.UI_Strings.str_Generating_Rings, Color.Black)
+        Dim direction = CType(Me.RingSetParametersControl.drillDirectionCombobox.SelectedEnumValue, Views.Controls.RingSetParametersControl.DrillDirection)
+        lastGenThread = New Thread(Sub() generateRings(dialogueContext, direction))
+        lastGenThread.Start()
+    End Sub
+
+    ''' <summary>
+    ''' The set the last generation previewed (or made, or appended to) leaves the scenario, with the rings
+    ''' still waiting to be previewed; the next generation's rings are previewed in a set of their own.
+    ''' </summary>
+    Private Sub dropPreview()
         SyncLock _vRuleRingNamingConvention_ThreadLock
             If Me._ringSet IsNot Nothing Then
                 _global.ActiveProject.ActiveScenario.RingSets.Remove(Me._ringSet)
@@ -106,14 +121,6 @@ Partial Public Class CreateRingSet5
         SyncLock Me.dicedBunchOfNewRings
             Me.dicedBunchOfNewRings.Clear()
         End SyncLock
-        Dim dialogueContext = SynchronizationContext.Current
-        _cancellationTokenSource = New CancellationTokenSource()
-        Me.okButton.Enabled = False
-        ClearOutputText()
-        PostNotification(My.Resources.UI_Strings.str_Generating_Rings, Color.Black)
-        Dim direction = CType(Me.RingSetParametersControl.drillDirectionCombobox.SelectedEnumValue, Views.Controls.RingSetParametersControl.DrillDirection)
-        lastGenThread = New Thread(Sub() generateRings(dialogueContext, direction))
-        lastGenThread.Start()
     End Sub
 
     Private Sub generateRings(ByVal dialogueContext As SynchronizationContext, ByVal direction As Views.Controls.RingSetParametersControl.DrillDirection)
@@ -140,6 +147,8 @@ Partial Public Class CreateRingSet5
             _cancellationTokenSource = New CancellationTokenSource()
             Me.okButton.Enabled = False
             _global.ActiveProject.ActiveScenario.RingSets.Remove(Me._ringSet2)
+            ' The last summary made the appended set the window's set: its preview would add the new rings to it too.
+            dropPreview()
 
             ' Only entities listed in _generatedRings are kept. Any other entities in _ringSet2
             ' are removed before regeneration.

@@ -141,9 +141,10 @@ Namespace Aegis.MainWindow
 
         ''' <summary>
         ''' Opens the creation window from the ribbon (or with the command given), picks the drive's line and the
-        ''' database's first rig, lets the test set the window's values, and waits for the rings it generates.
+        ''' database's first rig, lets the test set the window's values, and waits for the rings it generates; then,
+        ''' if given, types the values of typedOnceShown over the layout shown and waits for the rings again.
         ''' </summary>
-        Private Function Generate(command As String, setUp As Action(Of Form)) As Global.Aegis.CreateRingSet5
+        Private Function Generate(command As String, setUp As Action(Of Form), Optional typedOnceShown As Action(Of Form) = Nothing) As Global.Aegis.CreateRingSet5
             ' The window keeps the test's thread as its UI thread: the generation posts its rings back to it.
             WindowsFormsSynchronizationContext.AutoInstall = False
             Try
@@ -154,13 +155,15 @@ Namespace Aegis.MainWindow
                 If lines.SelectedIndex < 0 Then lines.SelectedIndex = 0
                 Dim rigs = Find(Of Global.CalteNor.DrillRigComboBox)(window, "DrillRigCombobox")
                 rigs.SelectedIndex = rigs.Drills.FindIndex(Function(d) d IsNot Nothing)
-                setUp(window)
-                Dim steady = Stopwatch.StartNew()
-                Pump(Function()
-                         Dim active = _settings.ActiveProject.ActiveScenario.ActiveRingSet
-                         If active Is Nothing OrElse active.RingEntities.Count = 0 OrElse window.Text.Contains("%") Then steady.Restart()
-                         Return steady.Elapsed.TotalSeconds > 1
-                     End Function)
+                For Each typed In {setUp, typedOnceShown}.Where(Function(t) t IsNot Nothing)
+                    typed(window)
+                    Dim steady = Stopwatch.StartNew()
+                    Pump(Function()
+                             Dim active = _settings.ActiveProject.ActiveScenario.ActiveRingSet
+                             If active Is Nothing OrElse active.RingEntities.Count = 0 OrElse window.Text.Contains("%") Then steady.Restart()
+                             Return steady.Elapsed.TotalSeconds > 1
+                         End Function)
+                Next
                 Return window
             Finally
                 WindowsFormsSynchronizationContext.AutoInstall = True
@@ -219,23 +222,28 @@ Namespace Aegis.MainWindow
         End Sub
 
         <Fact>
-        Public Sub AppendedRingsContinueTheActiveRingSetAlongItsLine()
+        Public Sub AppendedRingsContinueTheActiveRingSetAlongItsLineAtTheBurdenTyped()
             Dim window = Generate("createRingSetButton", Sub(w)
                                                              Dim placement = Tab(w, 1)
-                                                             TypeInto(Find(Of Control)(placement, "burdenUnitNumericDisplayTextbox"), "10")
                                                              Find(Of DevComponents.DotNetBar.Controls.CheckBoxX)(placement, "ringLimitCheckBox").Checked = True
-                                                             TypeInto(Find(Of Control)(placement, "ringLimitDoubleUnitInput"), "4")
+                                                             TypeInto(Find(Of Control)(placement, "ringLimitDoubleUnitInput"), "2")
                                                              Find(Of Control)(w, "ringSetNameTextbox").Text = "Stope A"
                                                          End Sub)
             Find(Of Button)(window, "okButton").PerformClick()
             Dim ringSet = _settings.ActiveProject.ActiveScenario.ActiveRingSet
-            ' The window opens on the set's line and the last layout (four rings at 10 ft).
-            window = Generate("appendRingsMenuItem", Sub(w) Return)
+            ' The window opens on the set's line and the last layout (two rings), generating them; once they show, 8 ft
+            ' between rings and a limit of three are typed.
+            window = Generate("appendRingsMenuItem", Sub(w) Return,
+                              Sub(w)
+                                  Dim placement = Tab(w, 1)
+                                  TypeInto(Find(Of Control)(placement, "burdenUnitNumericDisplayTextbox"), "8")
+                                  TypeInto(Find(Of Control)(placement, "ringLimitDoubleUnitInput"), "3")
+                              End Sub)
             Find(Of Button)(window, "okButton").PerformClick()
             Assert.Same(ringSet, _settings.ActiveProject.ActiveScenario.RingSets.Single())
-            Assert.Equal(Enumerable.Range(1, 8).Select(Function(i) i.ToString()), ringSet.RingEntities.Select(Function(r) r.Id))
+            Assert.Equal(Enumerable.Range(1, 5).Select(Function(i) i.ToString()), ringSet.RingEntities.Select(Function(r) r.Id))
             Dim along = ringSet.RingEntities.Select(Function(r) r.ReferencePoint.Y).ToList()
-            Assert.All(Enumerable.Range(1, 7), Sub(i) Assert.Equal(3.048, along(i) - along(i - 1), 6))
+            Assert.All(Enumerable.Range(2, 3), Sub(i) Assert.Equal(2.4384, along(i) - along(i - 1), 6))
         End Sub
 
         <Fact>
