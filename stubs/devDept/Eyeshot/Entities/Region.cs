@@ -33,11 +33,8 @@ namespace devDept.Eyeshot.Entities
 
         internal override IEnumerable<Point3D> GetPoints(BlockKeyedCollection blocks) => Contour;
 
-        private List<IndexTriangle> Fill()
-        {
-            if (Contour.Length < 3) throw new ArgumentException("A region needs an outline of at least three points.");
-            return PolygonTriangulator.Triangulate(Contour, Plane);
-        }
+        /// <summary>The triangles filling the outline: none when it has fewer than three points (no area).</summary>
+        private List<IndexTriangle> Fill() => PolygonTriangulator.Triangulate(Contour, Plane);
 
         /// <summary>The region filled with triangles.</summary>
         public Mesh ConvertToMesh(double tolerance, GMesh.natureType nature) => new Mesh(Copied(Contour), Fill());
@@ -76,10 +73,14 @@ namespace devDept.Eyeshot.Entities
             return Solid(sections);
         }
 
-        /// <summary>The mesh closing the sections (copies of the outline) with side quads and two end caps.</summary>
+        /// <summary>
+        /// The mesh closing the sections (copies of the outline) with side quads and two end caps; an empty mesh
+        /// when the outline has no area to close.
+        /// </summary>
         private Mesh Solid(IList<Point3D[]> sections)
         {
             var cap = Fill();
+            if (cap.Count == 0) return new Mesh();
             int n = Contour.Length, last = (sections.Count - 1) * n;
             var triangles = new List<IndexTriangle>();
             foreach (var t in cap)
