@@ -132,14 +132,14 @@ Public Class RingRenderer2D
             For Each p As Point3 In slot.PivotPoints
                 _slotPivots.Add(To2d(p))
             Next
-            If slot.Boundary IsNot Nothing AndAlso slot.Coordinates IsNot Nothing Then
-                ' The slot boundary is given in the slot's own plane coordinates.
-                Dim boundary As New List(Of PointF)
-                For Each p As PointF In slot.Boundary.Points
-                    Dim world As Point3 = slot.Coordinates.getPointAt(p.X, p.Y)
-                    boundary.Add(To2d(world))
-                Next
-                _slotBoundary = New PathF(boundary)
+            ' In the ring's plane the slot covers the band of its outer holes, collar to toe, widened by their radius
+            ' (its pattern's boundary lies across the ring's plane, where it has no area).
+            Dim outer = slot.OuterHoles
+            If outer.Length > 0 Then
+                Dim across As VectorF = To2d(slot.Coordinates.uVector).Norm()
+                Dim left = outer.First(), right = outer.Last()
+                _slotBoundary = New PathF({To2d(left.Collar) - CSng(left.Radius) * across, To2d(left.Toe) - CSng(left.Radius) * across,
+                                           To2d(right.Toe) + CSng(right.Radius) * across, To2d(right.Collar) + CSng(right.Radius) * across})
             End If
             For Each deck As SlotDeck In slot.Decks
                 Dim outline = DeckOutline(deck)

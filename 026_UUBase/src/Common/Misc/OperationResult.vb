@@ -11,7 +11,8 @@ Namespace Common
         End Sub
 
         Public ReadOnly Property Name As String
-        Public Property Pass As Boolean
+        ''' <summary>A result passes unless told otherwise (an exploded slot gives back a bare result).</summary>
+        Public Property Pass As Boolean = True
         Public Property Description As String
 
     End Class
