@@ -34,8 +34,10 @@ Public Class BlastNode
         _scenario = scenario
         _blast = blast
 
-        ' Children are built once, from the blast's state at construction.
+        ' Children are built from the blast's state, and again when its break mesh, field or reports change.
         UpdateBreakMeshChildNodes()
+        AddHandler blast.PropertyChanged, Sub(sender, e) If e.PropertyName = Blast.BREAK_MESH_PROPERTY_IDENTIFIER OrElse e.PropertyName = Blast.FIELD_PROPERTY_IDENTIFIER Then UpdateBreakMeshChildNodes()
+        AddHandler blast.BinaryReports.CollectionChanged, Sub() UpdateBreakMeshChildNodes()
 
     End Sub
 

@@ -11,6 +11,18 @@ Public Class UnitChargeCalculatedValues
 
 	Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
+	''' <summary>
+	''' Raised with PropertyChanged: the calculator's result boxes follow these (Mono's bindings follow a property's own
+	''' Changed event, not PropertyChanged).
+	''' </summary>
+	Public Event TimeToFreeFaceChanged As EventHandler
+	Public Event UnitChargeLengthChanged As EventHandler
+	Public Event UnitChargeInternalAreaChanged As EventHandler
+	Public Event UnitChargeVolumeChanged As EventHandler
+	Public Event UnitChargeWeightChanged As EventHandler
+	Public Event UnitChargeEnergyChanged As EventHandler
+	Public Event UnitChargeImpluseChanged As EventHandler
+
 	Public Sub OnPropertyChanged(str As String)
 		RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(str))
 	End Sub
@@ -32,6 +44,7 @@ Public Class UnitChargeCalculatedValues
 			If Not value.EffectivelyEquals(_timeToFreeFace, 0.00001) Then
 				_timeToFreeFace = value
 				OnPropertyChanged(PI_TIME_TO_FREE_FACE)
+				RaiseEvent TimeToFreeFaceChanged(Me, EventArgs.Empty)
 			End If
 		End Set
 	End Property
@@ -52,6 +65,7 @@ Public Class UnitChargeCalculatedValues
 			If Not value.EffectivelyEquals(_unitChargeLength, 0.00001) Then
 				_unitChargeLength = value
 				OnPropertyChanged(PI_UNIT_CHARGE_LENGTH)
+				RaiseEvent UnitChargeLengthChanged(Me, EventArgs.Empty)
 			End If
 		End Set
 	End Property
@@ -71,6 +85,7 @@ Public Class UnitChargeCalculatedValues
 			If Not value.EffectivelyEquals(_unitChargeInternalArea, 0.00001) Then
 				_unitChargeInternalArea = value
 				OnPropertyChanged(PI_UNIT_CHARGE_INTERNAL_AREA)
+				RaiseEvent UnitChargeInternalAreaChanged(Me, EventArgs.Empty)
 			End If
 		End Set
 	End Property
@@ -90,6 +105,7 @@ Public Class UnitChargeCalculatedValues
 			If Not value.EffectivelyEquals(_unitChargeVolume, 0.00001) Then
 				_unitChargeVolume = value
 				OnPropertyChanged(PI_UNIT_CHARGE_VOLUME)
+				RaiseEvent UnitChargeVolumeChanged(Me, EventArgs.Empty)
 			End If
 		End Set
 	End Property
@@ -109,6 +125,7 @@ Public Class UnitChargeCalculatedValues
 			If Not value.EffectivelyEquals(_unitChargeWeight, 0.00001) Then
 				_unitChargeWeight = value
 				OnPropertyChanged(PI_UNIT_CHARGE_WEIGHT)
+				RaiseEvent UnitChargeWeightChanged(Me, EventArgs.Empty)
 			End If
 		End Set
 	End Property
@@ -128,6 +145,7 @@ Public Class UnitChargeCalculatedValues
 			If Not value.EffectivelyEquals(_unitChargeEnergy, 0.00001) Then
 				_unitChargeEnergy = value
 				OnPropertyChanged(PI_UNIT_CHARGE_ENERGY)
+				RaiseEvent UnitChargeEnergyChanged(Me, EventArgs.Empty)
 			End If
 		End Set
 	End Property
@@ -147,6 +165,7 @@ Public Class UnitChargeCalculatedValues
 			If Not value.EffectivelyEquals(_unitChargeImpluse, 0.00001) Then
 				_unitChargeImpluse = value
 				OnPropertyChanged(PI_UNIT_CHARGE_IMPULSE)
+				RaiseEvent UnitChargeImpluseChanged(Me, EventArgs.Empty)
 			End If
 		End Set
 	End Property

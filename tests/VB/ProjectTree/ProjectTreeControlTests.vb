@@ -77,11 +77,11 @@ Namespace ProjectTree
             End Property
         End Class
 
-        Private Shared Function TreeOf(ByVal control As ProjectTreeControl) As CustomTree
+        Friend Shared Function TreeOf(ByVal control As ProjectTreeControl) As CustomTree
             Return control.Controls.OfType(Of CustomTree)().Single()
         End Function
 
-        Private Shared Function Rows(ByVal nodes As NodeCollection) As IEnumerable(Of ProjectTreeRow)
+        Friend Shared Function Rows(ByVal nodes As NodeCollection) As IEnumerable(Of ProjectTreeRow)
             Return nodes.Cast(Of ProjectTreeRow)().SelectMany(Function(r) {r}.Concat(Rows(r.Nodes)))
         End Function
 
@@ -95,7 +95,7 @@ Namespace ProjectTree
         End Sub
 
         ''' <summary>Right-clicks the row of a node and gives the context menu the tree pops up.</summary>
-        Private Shared Function ContextMenu(ByVal control As ProjectTreeControl, ByVal node As AbstractProjectTreeNode) As ButtonItem
+        Friend Shared Function ContextMenu(ByVal control As ProjectTreeControl, ByVal node As AbstractProjectTreeNode) As ButtonItem
             Dim tree = TreeOf(control)
             Raise(tree, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, 30, RowY(control, node), 0))
             Return DirectCast(tree.ContextMenuBar.Items(0), ButtonItem)
@@ -109,7 +109,7 @@ Namespace ProjectTree
             Return Enumerable.Range(0, tree.Height).First(Function(v) tree.GetNodeAt(30, v) Is row)
         End Function
 
-        Private Shared Function Item(ByVal menu As ButtonItem, ByVal text As String) As ButtonItem
+        Friend Shared Function Item(ByVal menu As ButtonItem, ByVal text As String) As ButtonItem
             Return menu.SubItems.OfType(Of ButtonItem)().Single(Function(i) i.Text = text)
         End Function
 

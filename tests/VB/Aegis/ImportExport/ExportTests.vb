@@ -67,7 +67,7 @@ Namespace Aegis.ImportExport
         End Sub
 
         ''' <summary>The save dialog answered as the user does: the file type picked, the file's path typed, Save pressed.</summary>
-        Private Shared Sub Save(dialog As Form, fileType As String, file As String)
+        Friend Shared Sub Save(dialog As Form, fileType As String, file As String)
             Dim boxes = dialog.Controls.OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox)).ToList()
             Dim types = boxes.Single(Function(c) c.Items.Cast(Of Object)().Any(Function(t) t.ToString().Contains(fileType)))
             types.SelectedIndex = types.Items.Cast(Of Object)().ToList().FindIndex(Function(t) t.ToString().Contains(fileType))
