@@ -625,7 +625,7 @@ Public Class PrimingPointGrid
 		col_delay_number.Visible = viewmodel.Settings.DelayNumberColumnSettings.Visible
 		col_position.DisplayTrailingZeros = viewmodel.Settings.PrimingPointPositionColumnSettings.DisplayTrailingZeros
 		col_position.DisplayedDigits = viewmodel.Settings.PrimingPointPositionColumnSettings.Digits
-		col_position.DisplayUnit = viewmodel.Settings.PrimingPointPositionColumnSettings.Unit
+		col_position.ColumnSpecificUnit = viewmodel.Settings.PrimingPointPositionColumnSettings.Unit
 	End Sub
 #End Region
 End Class

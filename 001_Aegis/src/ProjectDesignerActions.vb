@@ -204,14 +204,14 @@ Public Class ProjectDesignerActions
     End Sub
 
     ''' <summary>
-    ''' A priming point added to the charge at the distance given from the charge's collar, with
+    ''' A priming point added to the charge at the distance given from the charge's toe, with
     ''' the ring's priming primer and detonator, one of each.
     ''' </summary>
-    Public Sub AddNewPrimingPoint(owner As Control, ringEntity As RingEntity, charge As Charge, distanceFromChargeCollar As Double)
+    Public Sub AddNewPrimingPoint(owner As Control, ringEntity As RingEntity, charge As Charge, distanceFromChargeToe As Double)
         If ringEntity Is Nothing OrElse charge Is Nothing Then Return
         Dim primer = ringEntity.PrimingParameters?.Primer
         Dim detonator = ringEntity.PrimingParameters?.Detonator
-        Dim pp As New PrimingPoint(distanceFromChargeCollar, charge, primer, detonator, 1, 1)
+        Dim pp As New PrimingPoint(distanceFromChargeToe, charge, primer, detonator, 1, 1)
         charge.primingPoints.Add(pp)
         ringEntity.ChargesManuallyChanged({charge})
     End Sub

@@ -23,8 +23,9 @@ Namespace RingGeneration
             For Each charge In charges.ToList()
                 If charge Is Nothing OrElse charge.isInBlast Then Continue For
                 charge.primingPoints.Clear()
+                ' The positions count from the charge's collar, a priming point's from its toe.
                 For Each position In Positions(charge, parameters)
-                    charge.primingPoints.Add(New PrimingPoint(position, charge, parameters.Primer, parameters.Detonator, parameters.NumberOfPrimers, parameters.NumberOfDetonators))
+                    charge.primingPoints.Add(New PrimingPoint(charge.length - position, charge, parameters.Primer, parameters.Detonator, parameters.NumberOfPrimers, parameters.NumberOfDetonators))
                 Next
             Next
         End Sub

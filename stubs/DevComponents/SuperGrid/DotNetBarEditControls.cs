@@ -16,10 +16,10 @@ namespace DevComponents.DotNetBar.SuperGrid
     {
         public GridTextBoxXEditControl() { BorderStyle = BorderStyle.None; TextChanged += (s, e) => EditorSupport.Changed(this); }
 
-        public virtual object EditorValue { get => Text; set => Text = GetValue(value); }
+        public virtual object EditorValue { get => GetValue(Text); set => Text = GetValue(value); }
         public virtual Type EditorValueType => typeof(string);
 
-        /// <summary>The text the editor shows for a cell value.</summary>
+        /// <summary>The text the editor shows for a cell value, and the cell's value for the text typed.</summary>
         public virtual string GetValue(object value) => Convert.ToString(value);
 
         #region common members

@@ -953,7 +953,9 @@ namespace DevComponents.DotNetBar.SuperGrid
         public FilterEditType FilterEditType { get; set; }
         public CellVisualStyles CellStyles { get; set; } = new CellVisualStyles();
         public ColumnHeaderVisualStyles HeaderStyles { get; set; } = new ColumnHeaderVisualStyles();
-        public object EditorParams { get; set; }
+        private object _editorParams;
+        /// <summary>The edit control's arguments; new ones make the column's controls anew.</summary>
+        public object EditorParams { get => _editorParams; set { _editorParams = value; _editControl = _renderControl = null; } }
 
         public GridColumnCollection Columns => GridPanel?.Columns;
         public int ColumnIndex => Parent is GridPanel p ? p.Columns.IndexOf(this) : -1;

@@ -129,12 +129,12 @@ Public Class UpdatePrimingPointPositionCommand
                     Return Errors.NullCharge
                 ElseIf Not _ring.Ring.Holes.Contains(priming_point.Charge.Hole) Then
                     Return Errors.HoleNotInRing
-                ElseIf _updateToExactValue AndAlso _newPosition > (priming_point.Charge.Hole.length - priming_point.Charge.From) Then 
+                ElseIf _updateToExactValue AndAlso _newPosition > priming_point.Charge.To Then
 
-                    ' Ensure that primer products cannot be moved outside of the WHOLE hole.
+                    ' Ensure that primer products cannot be moved past the charge's toe.
                     Return Errors.RelativePositionTooLarge
 
-                ElseIf _updateToExactValue AndAlso _newPosition < (priming_point.Charge.Hole.length - priming_point.Charge.To) Then
+                ElseIf _updateToExactValue AndAlso _newPosition < priming_point.Charge.From Then
 
                     ' Ensure that a primer position cannot be undercut.
                     ' This should not be possible now, or in the future.

@@ -171,7 +171,7 @@ Namespace Common.Core
         End Property
 
         Friend Function OrderedPrimingPoints() As IEnumerable(Of PrimingPoint)
-            Return _primingPoints.OrderBy(Function(p) p.relativePosition)
+            Return _primingPoints.OrderBy(Function(p) p.distanceToCollar)
         End Function
 
         Public ReadOnly Property primerCount As Integer

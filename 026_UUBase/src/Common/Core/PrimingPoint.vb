@@ -5,7 +5,7 @@ Namespace Common.Core
 
     ''' <summary>
     ''' A place in a charge where primers and detonators are put: its distance from the charge's
-    ''' collar (relativePosition, m), the primer and detonator products and how many of each, the
+    ''' toe (relativePosition, m), the primer and detonator products and how many of each, the
     ''' detonator's delay and the time it fires (s).
     ''' </summary>
     <Serializable>
@@ -53,7 +53,7 @@ Namespace Common.Core
         <Browsable(False)>
         Public Property Charge As Charge
 
-        ''' <summary>The distance from the charge's collar (m).</summary>
+        ''' <summary>The distance from the charge's toe, towards its collar (m).</summary>
         Public Property relativePosition As Double
             Get
                 Return _relativePosition
@@ -66,14 +66,14 @@ Namespace Common.Core
 
         Public ReadOnly Property distanceToChargeCollar As Double
             Get
-                Return _relativePosition
+                Return If(Charge Is Nothing, _relativePosition, Charge.length - _relativePosition)
             End Get
         End Property
 
         ''' <summary>The distance from the hole's collar.</summary>
         Public ReadOnly Property distanceToCollar As Double
             Get
-                Return If(Charge Is Nothing, _relativePosition, Charge.From + _relativePosition)
+                Return If(Charge Is Nothing, _relativePosition, Charge.[To] - _relativePosition)
             End Get
         End Property
 
@@ -85,13 +85,13 @@ Namespace Common.Core
         Public ReadOnly Property Position As Point3
             Get
                 If Charge Is Nothing OrElse Charge.chargePolyline.PointCount = 0 Then Return Nothing
-                Return Charge.chargePolyline.getPointAt(_relativePosition)
+                Return Charge.chargePolyline.getPointAt(distanceToChargeCollar)
             End Get
         End Property
 
         ''' <summary>The relative position of a point this far from the hole's collar.</summary>
         Public Function GetRelativePositionFromDistanceToHoleCollar(distance As Double) As Double
-            Return If(Charge Is Nothing, distance, distance - Charge.From)
+            Return If(Charge Is Nothing, distance, Charge.[To] - distance)
         End Function
 
         ''' <summary>The relative position kept within the charge (0 to its length).</summary>

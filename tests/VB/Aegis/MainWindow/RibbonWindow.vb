@@ -1,6 +1,7 @@
 Imports DevComponents.DotNetBar
 Imports UUBase.Common.Core
 Imports UUBase.Common.Math.Geometry
+Imports UUBase.Licensing.Entities
 
 Namespace Aegis.MainWindow
 
@@ -18,8 +19,10 @@ Namespace Aegis.MainWindow
         Public ReadOnly RingSet As Global.Aegis.RingSet
         Public ReadOnly Mesh As Global.Aegis.AegisMesh
 
-        Public Sub New()
+        ''' <summary>The window; a licence given is held in-process, as the start's licence set-up leaves it.</summary>
+        Public Sub New(Optional licence As AegisLicense = Nothing)
             Global.Aegis.Scenario.DEFAULT_PREFIX = "Scenario"
+            Settings.SetLicense(licence)
             Main = New Global.Aegis.Main(Settings)
             Main.FlatFileRepository = New Global.UUBase.Data.Core.Files.CompressedFlatFileRepositoryService(Global.Aegis.ProjectConstants.DefaultDatabasePath)
             Main.FlatFileRepository.Load()

@@ -141,8 +141,8 @@ Namespace Aegis.Project
 
             Dim move As New Global.Aegis.Commands.PrimingPoints.UpdatePrimingPointPositionCommand(charge.primingPoints.ToList(), re, 3.0)
             move.Execute()
-            ' The new position is a distance from the hole's collar: 3 m is 1 m into the charge that begins at 2 m.
-            Assert.Equal(1.0, charge.primingPoints(0).relativePosition, 6)
+            ' The new position is a distance from the hole's collar: 3 m is 5 m up from the toe of the charge that ends at 8 m.
+            Assert.Equal(5.0, charge.primingPoints(0).relativePosition, 6)
             move.Undo()
             Assert.Equal(0.5, re.Ring.Holes(0).Charges(0).primingPoints(0).relativePosition, 6)
         End Sub

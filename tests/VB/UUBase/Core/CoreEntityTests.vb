@@ -170,7 +170,7 @@ Namespace UUBase.CoreEntities
             hole.addCharge(charge)
             charge.SetRange(3, 14)
             Dim detonator As New Detonator("D", "Electronic", False, 10)
-            charge.primingPoints.Add(New PrimingPoint(10, charge, New Primer("P", "Booster", 0.1, 0.04, 0.4), detonator, 1, 1) With {.PrimeTime = 0.025})
+            charge.primingPoints.Add(New PrimingPoint(1, charge, New Primer("P", "Booster", 0.1, 0.04, 0.4), detonator, 1, 1) With {.PrimeTime = 0.025})
             ring.PivotPoints.Add(hole.PivotPoint)
 
             Dim read As Ring

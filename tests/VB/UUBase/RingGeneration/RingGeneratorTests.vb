@@ -51,7 +51,7 @@ Namespace UUBase.RingGenerationTests
                 Assert.Equal(If(i Mod 2 = 0, 2.0, 3.0), c.From, 6)
                 Assert.Equal(h.length() - 1, c.To, 6)
                 Assert.Equal(0.045, c.Radius, 6)
-                Assert.Equal(c.length - 0.5, Assert.Single(c.primingPoints).relativePosition, 6)
+                Assert.Equal(c.To - 0.5, Assert.Single(c.primingPoints).distanceToCollar, 6)
             Next
         End Sub
 
