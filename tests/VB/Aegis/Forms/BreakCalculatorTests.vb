@@ -81,6 +81,31 @@ Namespace Aegis.Forms
             End Using
         End Sub
 
+        ''' <summary>
+        ''' The radial break calculator from the break workbook's start screen (btn_radial_break): its show additional values
+        ''' button shows the calculated values and hides them again, and both times the static tensile strength's row stays in
+        ''' view in the data panel, its label and input within it.
+        ''' </summary>
+        <Fact>
+        Public Sub ShowAdditionalValuesKeepsTheTensileStrengthInView()
+            Using window As New MainWindow.RibbonWindow()
+                Dim workbook = window.Click(Of Global.Aegis.DesignerBreakCalculatorDock)("btn_break_workbook")
+                DirectCast(workbook.StartScreen.Controls.Find("btn_radial_break", True).Single(), Button).PerformClick()
+                Dim calculator = workbook.Pages(workbook.Pages.Count - 1).Controls.OfType(Of Global.Aegis.BreakControl)().Single()
+                Dim bar = DirectCast(calculator.Controls.Find("Bar1", True).Single(), DevComponents.DotNetBar.Bar)
+                Dim showValues = bar.Items.OfType(Of DevComponents.DotNetBar.ButtonItem)().Single(Function(i) i.Name = "btn_show_additional_values")
+                Dim data = calculator.Controls.Find("panel_data", True).Single()
+                Dim sts = calculator.Controls.Find("panel_sts", True).Single()
+                For Each shown In {True, False}
+                    showValues.RaiseClick()
+                    Application.DoEvents()
+                    Assert.Equal(shown, calculator.Controls.Find("panel_calculated_values", True).Single().Visible)
+                    Assert.True(data.ClientRectangle.Contains(sts.Bounds), $"{sts.Bounds} in {data.ClientRectangle}")
+                    Assert.All(sts.Controls.Cast(Of Control)(), Sub(c) Assert.True(sts.ClientRectangle.Contains(c.Bounds), $"{c.Name} {c.Bounds} in {sts.ClientRectangle}"))
+                Next
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
