@@ -158,7 +158,8 @@ Public Class CostModel
 
     Private Shared Sub AddRule(rules As List(Of CostRule), comparer As CompareCostRules, product As CostRule.ProductType, name As String, metric As Boolean)
         If String.IsNullOrEmpty(name) Then Return
-        Dim rule As New CostRule() With {.ProjectMetricUnits = metric, .Product = product, .Name = name}
+        ' The group (the product's description) gives the rule the unit its product is costed in.
+        Dim rule As New CostRule() With {.ProjectMetricUnits = metric, .Group = LocalizableDescriptionAttribute.GetEnumDescription(product, 0), .Product = product, .Name = name}
         If Not rules.Contains(rule, comparer) Then rules.Add(rule)
     End Sub
 

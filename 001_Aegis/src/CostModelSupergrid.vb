@@ -236,7 +236,7 @@ Public Class CostModelSupergrid
 
         Grid.Columns.Add(New GridColumn(My.Resources.UI_Strings.str_Name1) With {.EditorType = GetType(GridTextBoxXEditControl), .HeaderText = My.Resources.UI_Strings.str_Name1, .DataPropertyName = "Name", .ResizeMode = ColumnResizeMode.AutoSizeAllCells})
         'add at end
-        _col = New GridColumn(My.Resources.UI_Strings.str_Value) With {.HeaderText = String.Format(My.Resources.UI_Strings.str_Value2, cost_model.CurrencySymbol), .DataPropertyName = "Value", .EditorType = GetType(GridDoubleInputEditControl), .ResizeMode = ColumnResizeMode.AutoSizeAllCells}
+        _col = New GridColumn(My.Resources.UI_Strings.str_Value) With {.HeaderText = String.Format(My.Resources.UI_Strings.str_Value2, cost_model.CurrencySymbol), .DataPropertyName = CostRule.PI_COST_VALUE, .EditorType = GetType(GridDoubleInputEditControl), .ResizeMode = ColumnResizeMode.AutoSizeAllCells}
         _col.CellStyles.Default.Alignment = Style.Alignment.MiddleRight
 
         Grid.Columns.Add(_col)

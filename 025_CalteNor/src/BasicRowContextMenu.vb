@@ -73,6 +73,19 @@ Public Class BasicRowContextMenu
         End Get
     End Property
 
+    ''' <summary>The menu's entries: insert, delete, move up and down, copy, cut, paste and clear, each raising its event.</summary>
+    Public Sub New()
+        _insert_row_button = MenuEntry("Insert", AddressOf InsertRowButton_Click)
+        _delete_row_button = MenuEntry(My.Resources.Strings.str_Delete, AddressOf DeleteRowsButton_Click)
+        _row_move_up = MenuEntry(My.Resources.Strings.str_Move_Up, AddressOf MoveRowUpButton_Click)
+        _row_move_down = MenuEntry(My.Resources.Strings.str_Move_Down, AddressOf MoveRowDownButton_Click)
+        _copy_cells = MenuEntry(My.Resources.Strings.str_Copy, AddressOf CellsCopyButton_Click)
+        _cut_cells = MenuEntry(My.Resources.Strings.str_Cut, AddressOf CutCellsButton_Click)
+        _paste_cells = MenuEntry(My.Resources.Strings.str_Paste, AddressOf PasteCellsButton_Click)
+        _clear_cells = MenuEntry(My.Resources.Strings.str_Clear, AddressOf ClearCellsButton_Click)
+        SubItems.AddRange(New BaseItem() {_insert_row_button, _delete_row_button, _row_move_up, _row_move_down, _copy_cells, _cut_cells, _paste_cells, _clear_cells})
+    End Sub
+
     Public Overrides Sub Popup(p As Point, grid_panel As GridPanel)
         ' With no grid panel the menu is not shown and the button states stay as they were.
         If Not grid_panel Is Nothing Then

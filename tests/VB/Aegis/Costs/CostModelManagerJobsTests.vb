@@ -1,0 +1,71 @@
+Imports System.Reflection
+Imports DevComponents.DotNetBar
+Imports DevComponents.DotNetBar.SuperGrid
+
+Namespace Aegis.Costs
+
+    ''' <summary>
+    ''' A cost model made in the cost model manager (the analyzer ribbon's button): New with the file named in the save
+    ''' dialog, the rules the scenario needs added, their costs typed in the grid and the model saved; then applied to the
+    ''' scenario from the ribbon (a pick in the cost model selector and its OK), which opens the scenario's costs.
+    ''' </summary>
+    Public Class CostModelManagerJobsTests
+
+        Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+
+        Private Shared Function Item(form As Form, name As String) As ButtonItem
+            Return DirectCast(form.GetType().GetProperty(name, Flags).GetValue(form), ButtonItem)
+        End Function
+
+        ''' <summary>A height within the row of the node, shown.</summary>
+        Friend Shared Function RowY(tree As DevComponents.AdvTree.AdvTree, node As DevComponents.AdvTree.Node) As Integer
+            node.EnsureVisible()
+            Return Enumerable.Range(0, tree.Height).First(Function(v) tree.GetNodeAt(30, v) Is node)
+        End Function
+
+        <Fact>
+        Public Sub AModelMadeFromTheScenarioInTheManagerIsAppliedToIt()
+            Dim file = IO.Path.Combine(Global.Aegis.ProjectConstants.CostModelsPath, "Stope costs" & Global.Aegis.ProjectConstants.CostModelExtension)
+            Try
+                Using window As New MainWindow.RibbonWindow()
+                    Dim scenario = window.Settings.ActiveProject.ActiveScenario
+                    Dim manager = window.Click(Of Global.Aegis.CostModelManager)("btn_cost_model_manager")
+                    ModalDialogs.PickFile(file)
+                    Item(manager, "btn_new_cost_model").RaiseClick()
+                    Item(manager, "btn_scenario_costs").RaiseClick()
+                    ' The scenario's one product (its ANFO, in its hole diameter) gets a cost typed in its row; the user leaves the cell.
+                    Dim grid = MainWindow.RibbonWindow.Inner(Of Global.Aegis.CostModelSupergrid)(manager).SuperGridControl1
+                    Dim cell = grid.PrimaryGrid.Rows.OfType(Of GridRow)().Single().Cells.Cast(Of GridCell)().Single(Function(c) c.GridColumn.DataPropertyName = "CostDoubleValue")
+                    Assert.True(cell.BeginEdit(True))
+                    Dim editor = DirectCast(grid.ActiveEditor, Control)
+                    editor.Text = "1.2"
+                    GetType(Control).GetMethod("OnLostFocus", Flags).Invoke(editor, {EventArgs.Empty})
+                    cell.EndEdit()
+                    Item(manager, "btn_save").RaiseClick()
+                    manager.Close()
+                    Assert.True(manager.IsDisposed)
+
+                    ModalDialogs.Answer(Function(f) TypeOf f Is Global.Aegis.CostModelSelector,
+                                        Sub(selector)
+                                            Dim tree = MainWindow.RibbonWindow.Inner(Of DevComponents.AdvTree.AdvTree)(selector)
+                                            Dim node = Project.ProjectFilesJobsTests.Rows(tree.Nodes).Single(Function(n) n.Text = IO.Path.GetFileName(file))
+                                            Dim click As New MouseEventArgs(MouseButtons.Left, 1, 30, RowY(tree, node), 0)
+                                            GetType(Control).GetMethod("OnMouseDown", Flags).Invoke(tree, {click})
+                                            GetType(Control).GetMethod("OnMouseUp", Flags).Invoke(tree, {click})
+                                            DirectCast(selector.Controls.Find("btn_ok", True).Single(), ButtonX).PerformClick()
+                                        End Sub)
+                    window.Item(Of ButtonItem)("btn_apply_cost_model").RaiseClick()
+                    Dim rule = scenario.CostsApplied.AppliedCostModel.CostRules.Single()
+                    Assert.Equal((1.2, Global.UUBase.Common.Math.Units.Cost.unit.per_lb), (rule.CostDoubleValue, rule.CostUnit))
+                    ' The scenario's costs open: the one rule prices its charges.
+                    Dim costs = Application.OpenForms.OfType(Of Global.Aegis.ScenarioCostsForm)().Single()
+                    Assert.Equal({"1", "0"}, {"lbl_costs_used", "lbl_costs_unused"}.Select(Function(name) costs.Controls.Find(name, True).Single().Text))
+                End Using
+            Finally
+                IO.File.Delete(file)
+            End Try
+        End Sub
+
+    End Class
+
+End Namespace
