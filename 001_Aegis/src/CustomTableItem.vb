@@ -12,15 +12,16 @@ Public MustInherit Class CustomTableItem
   Protected _showTotals As Boolean
   Private _CURRENT_VERSION As Integer = 2
   Private ReadOnly _versionMapping As New Dictionary(Of Integer, Integer) From {{71, 2}} ' maps release version to file version
+  ''' <summary>A table whose headers are its rows, until a subclass says they are its columns.</summary>
   Public Sub New()
     MyBase.New()
+    createHeaders()
   End Sub
 
   ''' <summary>A table whose headers are its columns (True) or its rows (False).</summary>
   Protected Sub New(ByVal columns As Boolean)
     Me.New()
     _columns = columns
-    createHeaders()
   End Sub
 
 #Region "properties"

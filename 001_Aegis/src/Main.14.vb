@@ -324,11 +324,11 @@ Partial Public Class Main
     End Sub
 
     Private Sub On_ReportNewOrEditInvoked(ByVal sender As Object, ByVal e As ReportGalleryBuilder2.ReportNewOrEditEventArgs)
-        ' With no item chosen, a blank report of the requested type is created, with one blank page
+        ' With no item chosen, a blank template of the requested type is created, with one blank page
         ' as the editor keeps at least one.
         Dim selectedReport As Report = e.Item
         If selectedReport Is Nothing Then
-            selectedReport = New Report With {.Type = e.ReportType}
+            selectedReport = Report.RecoverReportTemplate(New Report With {.Type = e.ReportType})
             selectedReport.Add(New ReportPage())
         End If
         ' The editor is not opened while the project holds objects that fail this check.

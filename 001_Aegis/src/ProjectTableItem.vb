@@ -4,6 +4,22 @@ Imports UUBase
 Public Class ProjectTableItem
     Inherits CustomTableItem
 
+    ''' <summary>A table of the project's scenarios, one row each; its headers are its columns.</summary>
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
+    ''' <summary>Its headers are read back as PerScenarioTableHeader, as populate casts them.</summary>
+    Public Overrides Sub ReadFromStream(inputStream As IO.Stream)
+        MyBase.ReadFromStreamAndReadHeaders(inputStream, GetType(PerScenarioTableHeader))
+    End Sub
+
     <Editor(GetType(PerScenarioTableHeader.CollectionEditor), GetType(System.Drawing.Design.UITypeEditor))>
     Public ReadOnly Property Columns As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of TableHeader)
         Get

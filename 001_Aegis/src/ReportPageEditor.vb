@@ -40,6 +40,7 @@ Public Class ReportPageEditor
         _globalSettings = globalSettings
         _contextMenuBar = contextMenuBar
         _selection = New List(Of Tuple(Of IReportItem, Rectangle, PointF()))
+        buildContextMenu(contextMenuBar)
         _displayScale = 1
         _page = document.Report(0)
         AddHandler _page.ContentsChanged, AddressOf page_ContentsChanged

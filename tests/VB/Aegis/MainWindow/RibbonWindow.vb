@@ -18,8 +18,10 @@ Namespace Aegis.MainWindow
         Public ReadOnly RingSet As Global.Aegis.RingSet
         Public ReadOnly Mesh As Global.Aegis.AegisMesh
 
-        Public Sub New()
+        ''' <summary>A licence given is held before the window is made (as the start's licence set-up leaves it).</summary>
+        Public Sub New(Optional license As Global.UUBase.Licensing.Entities.AegisLicense = Nothing)
             Global.Aegis.Scenario.DEFAULT_PREFIX = "Scenario"
+            If license IsNot Nothing Then Settings.SetLicense(license)
             Main = New Global.Aegis.Main(Settings)
             Main.FlatFileRepository = New Global.UUBase.Data.Core.Files.CompressedFlatFileRepositoryService(Global.Aegis.ProjectConstants.DefaultDatabasePath)
             Main.FlatFileRepository.Load()

@@ -1,0 +1,107 @@
+Imports System.Reflection
+Imports DevComponents.AdvTree
+Imports DevComponents.DotNetBar
+
+Namespace Aegis.Reports
+
+    ''' <summary>
+    ''' A scenario report template made in the ribbon's scenario report gallery (its New opens the report editor), its
+    ''' items picked from the editor's menus and placed by a click on the page, saved under a name typed; picked in the
+    ''' gallery it adds a report to the scenario and opens it, where it is edited and saved; the project tree shows the
+    ''' report and its row's Delete removes it. (A double click on the row runs the row's first action, whose hidden name
+    ''' equals the double click's empty one, instead of opening the report.)
+    ''' </summary>
+    Public Class ReportTemplateJobsTests
+
+        Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+
+        ''' <summary>The scenario report gallery opened: its entries as its drop-down lists them.</summary>
+        Private Shared Function OpenGallery(window As MainWindow.RibbonWindow) As List(Of ButtonItem)
+            Dim button = window.Item(Of ButtonItem)("addScenarioReportButton")
+            DirectCast(GetType(ButtonItem).GetField("PopupOpen", Flags).GetValue(button), EventHandler).Invoke(button, EventArgs.Empty)
+            Return button.SubItems.OfType(Of ButtonItem)().ToList()
+        End Function
+
+        Private Shared Function EditorItem(editor As Form, name As String) As ButtonItem
+            Return DirectCast(editor.GetType().GetProperty(name, Flags).GetValue(editor), ButtonItem)
+        End Function
+
+        ''' <summary>Picks an item from the editor's menu and clicks the page where it goes.</summary>
+        Private Shared Sub Place(editor As Form, menuItem As String, at As Point)
+            EditorItem(editor, menuItem).RaiseClick()
+            Dim page = MainWindow.RibbonWindow.Inner(Of Global.Aegis.ReportPageEditor)(editor)
+            Dim click As New MouseEventArgs(MouseButtons.Left, 1, at.X, at.Y, 0)
+            GetType(Control).GetMethod("OnMouseDown", Flags).Invoke(page, {click})
+            GetType(Control).GetMethod("OnMouseUp", Flags).Invoke(page, {click})
+        End Sub
+
+        ''' <summary>The items of the report's pages, as the scenario keeps it.</summary>
+        Private Shared Function Items(report As Global.Aegis.BinaryReport) As String()
+            Using pages = report.RehydrateReport()
+                Return pages.SelectMany(Function(p) p).Select(Function(i) i.GetType().Name).ToArray()
+            End Using
+        End Function
+
+        ''' <summary>Runs the command, answering the report editor it opens with the edit given, then closing it.</summary>
+        Private Shared Sub InEditor(command As Action, edit As Action(Of Form))
+            ModalDialogs.Answer(Function(f) TypeOf f Is Global.Aegis.ReportEditor,
+                                Sub(editor)
+                                    edit(editor)
+                                    editor.Close()
+                                End Sub)
+            command()
+        End Sub
+
+        <Fact>
+        Public Sub ATemplateMadeInTheGalleryAddsAReportThatIsEditedAndDeletedFromTheTree()
+            Dim folder = Global.Aegis.ProjectConstants.ScenarioReportPath
+            Dim before = IO.Directory.GetFiles(folder)
+            Try
+                ' Deleting a report is refused in read-only mode, which a designer licence lifts (held in the test, not made by the start).
+                Using window As New MainWindow.RibbonWindow(New Global.UUBase.Licensing.Entities.AegisLicense() With {.CurrentDesignerLicense = New Global.UUBase.Licensing.Entities.AegisLicense.DesignerOptions() With {.Basic = True}})
+                    Dim scenario = window.Settings.ActiveProject.ActiveScenario
+                    Dim saveBefore = True, saveAfter = False
+                    InEditor(Sub() OpenGallery(window).Single(Function(b) TypeOf b.Tag Is Tuple(Of Global.Aegis.Report, Object) AndAlso DirectCast(b.Tag, Tuple(Of Global.Aegis.Report, Object)).Item1 Is Nothing).RaiseClick(),
+                             Sub(editor)
+                                 saveBefore = EditorItem(editor, "btn_save").Enabled
+                                 Place(editor, "mi_scenario_explosive_table", New Point(50, 50))
+                                 Place(editor, "mi_item_text", New Point(50, 300))
+                                 saveAfter = EditorItem(editor, "btn_save").Enabled
+                                 ModalDialogs.Answer(Function(f) TypeOf f Is Global.Aegis.IdAndDescriptionDialog2,
+                                                     Sub(dialog)
+                                                         MainWindow.RingSetCreationTests.TypeInto(dialog.Controls.Find("idStromaTextbox", True).Single(), "Stope sheet")
+                                                         DirectCast(dialog.Controls.Find("okButton", True).Single(), ButtonX).PerformClick()
+                                                     End Sub)
+                                 EditorItem(editor, "btn_save").RaiseClick()
+                             End Sub)
+                    Assert.Equal({False, True}, {saveBefore, saveAfter})
+
+                    ' Picked in the gallery, the template makes the scenario's report and opens it, where a text is added and saved.
+                    InEditor(Sub() OpenGallery(window).Single(Function(b) b.Text = "Stope sheet").RaiseClick(),
+                             Sub(editor)
+                                 Place(editor, "mi_item_text", New Point(400, 300))
+                                 EditorItem(editor, "btn_save").RaiseClick()
+                             End Sub)
+                    Assert.Equal({"ProjectTableItem", "TextItem", "TextItem"}, Items(scenario.BinaryReports.Single()))
+
+                    ' The project tree shows it under the scenario.
+                    Application.RaiseIdle(EventArgs.Empty)
+                    Dim tree = MainWindow.RibbonWindow.Inner(Of AdvTree)(window.Main.Controls.Find("ProjectTreeControl", True).Single())
+                    Dim row = Project.ProjectFilesJobsTests.Rows(tree.Nodes).Single(Function(n) n.Text = "Stope sheet")
+                    Dim y = Costs.CostModelManagerJobsTests.RowY(tree, row)
+
+                    ' Its row's Delete takes it out of the scenario.
+                    GetType(Control).GetMethod("OnMouseUp", Flags).Invoke(tree, {New MouseEventArgs(MouseButtons.Right, 1, 30, y, 0)})
+                    DirectCast(tree.ContextMenuBar.Items(0), ButtonItem).SubItems.OfType(Of ButtonItem)().Single(Function(i) i.Text = "Delete").RaiseClick()
+                    Assert.Empty(scenario.BinaryReports)
+                End Using
+            Finally
+                For Each file In IO.Directory.GetFiles(folder).Except(before)
+                    IO.File.Delete(file)
+                Next
+            End Try
+        End Sub
+
+    End Class
+
+End Namespace
