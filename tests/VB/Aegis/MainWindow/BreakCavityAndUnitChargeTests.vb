@@ -30,7 +30,14 @@ Namespace Aegis.MainWindow
         ''' its first cavity is computed.
         ''' </summary>
         Private Shared Function ComputedBreakCavity(window As RibbonWindow, Optional computing As Action(Of Form) = Nothing) As Global.Aegis.IsosurfaceForm
-            window.Item(Of ButtonItem)("Blast_IsosurfaceActiveButton").RaiseClick()
+            ' It computes on a thread of its own, posting back to the test's thread (kept as the window's UI thread).
+            WindowsFormsSynchronizationContext.AutoInstall = False
+            Try
+                TestUIThread.Enter()
+                window.Item(Of ButtonItem)("Blast_IsosurfaceActiveButton").RaiseClick()
+            Finally
+                WindowsFormsSynchronizationContext.AutoInstall = True
+            End Try
             Dim form = Application.OpenForms.OfType(Of Global.Aegis.IsosurfaceForm)().Single()
             computing?.Invoke(form)
             Assert.True(TestUIThread.WaitFor(Function() form.Controls.Find("okButton", True).Single().Enabled))
