@@ -156,7 +156,7 @@ Public Class CostModel
         Return rules
     End Function
 
-    Private Shared Sub AddRule(rules As List(Of CostRule), comparer As CompareCostRules, product As CostRule.ProductType, name As String, metric As Boolean)
+    Friend Shared Sub AddRule(rules As List(Of CostRule), comparer As CompareCostRules, product As CostRule.ProductType, name As String, metric As Boolean)
         If String.IsNullOrEmpty(name) Then Return
         ' The group (the product's description) gives the rule the unit its product is costed in.
         Dim rule As New CostRule() With {.ProjectMetricUnits = metric, .Group = LocalizableDescriptionAttribute.GetEnumDescription(product, 0), .Product = product, .Name = name}

@@ -242,8 +242,8 @@ Public Class CostModelSupergrid
         Grid.Columns.Add(_col)
         Grid.Columns.Add(New GridColumn(My.Resources.UI_Strings.str_Per) With {.HeaderText = My.Resources.UI_Strings.str_Per, .DataPropertyName = "CostUnit", .EditorType = GetType(GridDropDownComboBoxSmallCostUnitChoices), .ResizeMode = ColumnResizeMode.AutoSizeAllCells})
         Grid.Columns.Add(New GridColumn(My.Resources.UI_Strings.str_Additional_Details) With {.HeaderText = My.Resources.UI_Strings.str_Comments, .DataPropertyName = "Comments", .ResizeMode = ColumnResizeMode.AutoSizeAllCells})
-        Grid.Columns.Add(New GridColumn(My.Resources.UI_Strings.str_Date_Updated) With {.HeaderText = My.Resources.UI_Strings.str_Updated, .DataPropertyName = "ModifiedOn", .ResizeMode = ColumnResizeMode.AutoSizeAllCells})
-        Grid.Columns.Add(New GridColumn(My.Resources.UI_Strings.str_Date_Created) With {.HeaderText = My.Resources.UI_Strings.str_Created, .DataPropertyName = "CreatedOn", .ResizeMode = ColumnResizeMode.AutoSizeAllCells})
+        Grid.Columns.Add(New GridColumn(My.Resources.UI_Strings.str_Date_Updated) With {.HeaderText = My.Resources.UI_Strings.str_Updated, .DataPropertyName = CostRule.PI_DATE_UPDATED, .ResizeMode = ColumnResizeMode.AutoSizeAllCells})
+        Grid.Columns.Add(New GridColumn(My.Resources.UI_Strings.str_Date_Created) With {.HeaderText = My.Resources.UI_Strings.str_Created, .DataPropertyName = CostRule.PI_DATE_CREATED, .ResizeMode = ColumnResizeMode.AutoSizeAllCells})
 
         ' Display indexes 2 and 3 are the Value and Per columns because of the order they are
         ' added above (Group 0, Name 1, Value 2, Per 3). Reordering those adds moves the Cost

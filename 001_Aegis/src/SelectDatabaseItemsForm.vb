@@ -82,8 +82,7 @@ Public Class SelectDatabaseItemsForm
     End Sub
 
     Private Sub AddRule(product As CostRule.ProductType, name As String, metric As Boolean)
-        If String.IsNullOrEmpty(name) Then Return
-        _selectedRules.Add(New CostRule() With {.ProjectMetricUnits = metric, .Product = product, .Name = name})
+        CostModel.AddRule(_selectedRules, New CompareCostRules, product, name, metric)
     End Sub
 
     ''' <summary>A database item shown by its name.</summary>

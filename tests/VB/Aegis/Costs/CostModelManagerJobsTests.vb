@@ -41,6 +41,7 @@ Namespace Aegis.Costs
                     editor.Text = "1.2"
                     GetType(Control).GetMethod("OnLostFocus", Flags).Invoke(editor, {EventArgs.Empty})
                     cell.EndEdit()
+                    Assert.IsType(Of Date)(cell.GridRow.Cells.Cast(Of GridCell)().Single(Function(c) c.GridColumn.DataPropertyName = "DateUpdated").Value)
                     Item(manager, "btn_save").RaiseClick()
                     manager.Close()
                     Assert.True(manager.IsDisposed)
