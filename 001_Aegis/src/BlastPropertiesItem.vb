@@ -7,6 +7,16 @@ Imports UUBase.Common.DataStructures
 Public Class BlastPropertiesItem
     Inherits CustomTableItem
 
+    ''' <summary>The item as the report editor's menus insert it.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
 #Region "Methods"
     ''' <summary>
     ''' Passing the header type makes the headers read from the stream come back as

@@ -14,6 +14,11 @@ Public Class BlastSummaryTableItem
         ReadFromStream(inputStream)
     End Sub
 
+    ''' <summary>Its headers are read back as PerBlastTableHeader, as it casts them.</summary>
+    Public Overrides Sub ReadFromStream(inputStream As IO.Stream)
+        ReadFromStreamAndReadHeaders(inputStream, GetType(PerBlastTableHeader))
+    End Sub
+
 
 #Region "Properties"
     ''' <summary>

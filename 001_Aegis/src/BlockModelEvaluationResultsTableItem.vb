@@ -7,6 +7,16 @@ Imports Aegis.My.Resources
 Public Class BlockModelEvaluationResultsTableItem
     Inherits TableItem
 
+    ''' <summary>The item as the report editor's menus insert it.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
     Public Overrides ReadOnly Property Context As IReportItem.ItemContext
         Get
             Return IReportItem.ItemContext.Ring

@@ -1,6 +1,16 @@
 Public Class CadImageItem
     Inherits ImageReportItem
 
+    ''' <summary>An empty image, filled by a screen capture.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
     <System.ComponentModel.Browsable(False)>
     Public Overrides Property Image As Image
         Get

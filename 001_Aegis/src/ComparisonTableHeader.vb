@@ -4,6 +4,15 @@ Partial Public Class ComparisonTableHeader
     Inherits TableHeader
     Implements ICustomTypeDescriptor
 
+    ''' <summary>A column as the collection editor adds it.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>A column read back from the stream, as TableHeader writes it.</summary>
+    Public Sub New(inputStream As IO.Stream)
+        MyBase.New(inputStream)
+    End Sub
+
     ''' <summary>
     ''' NameOf keeps this identifier in step with the property if the property is renamed.
     ''' </summary>

@@ -9,6 +9,21 @@ Imports UUBase
 ''' </summary>
 Public Class ComparisonTableItem : Inherits CustomTableItem
 
+    ''' <summary>The item as the report editor's menus insert it.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
+    ''' <summary>Its headers are read back as ComparisonTableHeader, as it casts them.</summary>
+    Public Overrides Sub ReadFromStream(inputStream As IO.Stream)
+        ReadFromStreamAndReadHeaders(inputStream, GetType(ComparisonTableHeader))
+    End Sub
+
     <Editor(GetType(ComparisonTableHeader.CollectionEditor), GetType(System.Drawing.Design.UITypeEditor))>
     Public ReadOnly Property Columns As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of TableHeader)
         Get

@@ -204,7 +204,7 @@ Public Class DetonatorByLegLengthAndDelayTable
     Public Overrides Sub ReadFromStream(inputStream As Stream)
         ' The parent's data comes first in the stream, so this read must stay first, matching
         ' WriteParentToStream in every writer.
-        ReadParentFromStream(inputStream, GetType(GenericSortableTableItem(Of PerDetonatorByLegLengthAndDelayTableHeader.TableField)))
+        ReadParentFromStream(inputStream, GetType(PerDetonatorByLegLengthAndDelayTableHeader))
         Dim bw As New BinaryReader(inputStream)
         Dim version = bw.ReadInt32()
 

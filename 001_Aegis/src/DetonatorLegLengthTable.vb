@@ -211,7 +211,7 @@ Public Class DetonatorLegLengthTable
     'Rebuild the content of the header list from a stream.
     Public Overrides Sub ReadFromStream(inputStream As IO.Stream)
         'Read the parent content first
-        ReadParentFromStream(inputStream, GetType(GenericSortableTableItem(Of PerDetonatorByLegLengthTableHeader.TableField)))
+        ReadParentFromStream(inputStream, GetType(PerDetonatorByLegLengthTableHeader))
 
         Dim binaryReader As New IO.BinaryReader(inputStream)
         Dim version As Integer = binaryReader.ReadInt32

@@ -190,7 +190,7 @@ Public Class DetonatorByDelayTable
         Dim br As System.IO.BinaryReader
         Dim ver As Integer
         ' Parent settings come first. The order must match writeToStream.
-        ReadParentFromStream(inputStream, GetType(TableItem))
+        ReadParentFromStream(inputStream, GetType(PerDetonatorByDelayTableHeader))
         br = New System.IO.BinaryReader(inputStream)
         ver = br.ReadInt32()
         VersionHelpers.CheckVersion(_CURRENT_VERSION, ver, Me.GetType.Name)

@@ -182,7 +182,7 @@ Public Class DetonatorCountTable
     ''' </summary>
     Public Overrides Sub ReadFromStream(inputStream As System.IO.Stream)
         ' Parent settings come first, then this class's data. The order must match writeToStream.
-        ReadParentFromStream(inputStream, GetType(CustomTableItem))
+        ReadParentFromStream(inputStream, GetType(PerDetonatorCountTableHeader))
         Dim br As New System.IO.BinaryReader(inputStream)
         Dim ver As Integer = br.ReadInt32()
         VersionHelpers.CheckVersion(_CURRENT_VERSION, ver, Me.GetType.Name)

@@ -13,6 +13,11 @@ Public Class DiameterTableItem
         ReadFromStream(inputStream)
     End Sub
 
+    ''' <summary>Its headers are read back as PerDiameterTableHeader, as it casts them.</summary>
+    Public Overrides Sub ReadFromStream(inputStream As IO.Stream)
+        ReadFromStreamAndReadHeaders(inputStream, GetType(PerDiameterTableHeader))
+    End Sub
+
     Public Overrides ReadOnly Property Context As IReportItem.ItemContext
         Get
             Return IReportItem.ItemContext.Ring

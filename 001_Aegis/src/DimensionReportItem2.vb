@@ -20,6 +20,16 @@ Public Class DimensionReportItem2
 
     Inherits LineReportItem
 
+    ''' <summary>The item as the report editor's menus insert it.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
     Public Const SCALE_PROPERTY_IDENTIFIER As String = "Scale"
 
     Private _fScale As Single

@@ -21,6 +21,11 @@ Partial Public Class ExplosiveTable_DEPRECATED
         ReadFromStream(inputStream)
     End Sub
 
+    ''' <summary>Its headers are read back as PerExplosiveTableHeader, as it casts them.</summary>
+    Public Overrides Sub ReadFromStream(inputStream As IO.Stream)
+        ReadFromStreamAndReadHeaders(inputStream, GetType(PerExplosiveTableHeader))
+    End Sub
+
 
     ''' <summary>
     ''' The property grid opens this collection with the per-explosive header editor, so added

@@ -259,7 +259,7 @@ Partial Public Class ExtendedHoleTableItem
 
         ' When the base reports a value below 2, none of this item's own fields are read and they
         ' keep their current values.
-        If MyBase.ReadFromStreamAndReadHeaders(inputStream, GetType(ExtendedHoleTableItem)) < 2 Then Exit Sub
+        If MyBase.ReadFromStreamAndReadHeaders(inputStream, GetType(PerHoleTableHeader)) < 2 Then Exit Sub
 
         ' The reader is not disposed, because disposing it would also close the stream.
         Dim br = New BinaryReader(inputStream)

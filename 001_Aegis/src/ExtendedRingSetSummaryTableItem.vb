@@ -20,6 +20,11 @@ Public Class ExtendedRingSetSummaryTableItem
         ReadFromStream(inputStream)
     End Sub
 
+    ''' <summary>Its headers are read back as PerRingTableHeader, as it casts them.</summary>
+    Public Overrides Sub ReadFromStream(inputStream As IO.Stream)
+        ReadFromStreamAndReadHeaders(inputStream, GetType(PerRingTableHeader))
+    End Sub
+
 #Region "Private Fields"
     Private _columnSortOrder As TableSortOptions.RingSortOrderOptions
 

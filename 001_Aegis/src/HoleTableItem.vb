@@ -475,7 +475,7 @@ End Sub
 ''' flag.
 ''' </summary>
 Public Overrides Sub ReadFromStream(inputStream As Stream)
-Dim CURRENT_VERSION = MyBase.ReadFromStreamAndReadHeaders(inputStream, GetType(HoleTableItem))
+Dim CURRENT_VERSION = MyBase.ReadFromStreamAndReadHeaders(inputStream, GetType(PerHoleTableHeader))
 
 ' The base header version decides whether this item wrote any fields at all.
 If CURRENT_VERSION < 2 Then

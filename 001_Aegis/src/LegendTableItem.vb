@@ -6,6 +6,16 @@ Imports calmeZo.Utilities.Serialization.Binary
 Public Class LegendTableItem
     Inherits CustomTableItem
 
+    ''' <summary>The item as the report editor's menus insert it.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
     Public Const LEGEND_PROPERTY_IDENTIFIER As String = "Legend"
     Dim m_Version As Integer = calmeZo.Aegis.Base.Version.MostRecent
 

@@ -1,6 +1,15 @@
 Public Class MuckPileTableHeader_DEPRECATED
     Inherits TableHeader
 
+    ''' <summary>A column as the collection editor adds it.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>A column read back from the stream, as TableHeader writes it.</summary>
+    Public Sub New(inputStream As IO.Stream)
+        MyBase.New(inputStream)
+    End Sub
+
     Public Class CollectionEditor
         Inherits System.ComponentModel.Design.CollectionEditor
 

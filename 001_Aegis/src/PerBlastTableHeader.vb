@@ -13,6 +13,11 @@ Partial Public Class PerBlastTableHeader
 
   End Sub
 
+  ''' <summary>A column read back from the stream, as TableHeader writes it.</summary>
+  Public Sub New(inputStream As IO.Stream)
+    MyBase.New(inputStream)
+  End Sub
+
   Public Property ColumnValue As TableField
     Get
       Return CType(MyBase.Value, TableField)

@@ -6,6 +6,15 @@ Imports UUBase.Common.Core
 Partial Public Class PerExplosiveTableHeader
     Inherits TableHeader
     Implements ICustomTypeDescriptor
+
+    ''' <summary>A column as the collection editor adds it.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>A column read back from the stream, as TableHeader writes it.</summary>
+    Public Sub New(inputStream As IO.Stream)
+        MyBase.New(inputStream)
+    End Sub
     ''' <summary>
     ''' Must match the name passed to OnPropertyChanged in the ColumnValue setter, so listeners can
     ''' compare against this constant.

@@ -15,6 +15,15 @@ Public Class PerHoleTableHeader
     Inherits TableHeader
     Implements ICustomTypeDescriptor
 
+    ''' <summary>A column as the collection editor adds it.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>A column read back from the stream, as TableHeader writes it.</summary>
+    Public Sub New(inputStream As IO.Stream)
+        MyBase.New(inputStream)
+    End Sub
+
     Public Const COLUMN_VALUE_PROPERTY_IDENTIFIER As String = "ColumnValue"
     Public Const CUSTOM_FORMULA_PROPERTY_IDENTIFIER As String = "CustomFormula"
     ''' <summary>The start-delay setting of the delay columns (StartDelay, Delays, UniqueDelays); no property of the header bears it yet.</summary>

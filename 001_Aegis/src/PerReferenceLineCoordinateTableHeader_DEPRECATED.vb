@@ -3,6 +3,15 @@ Imports UUBase
 Public Class PerReferenceLineCoordinateTableHeader_DEPRECATED
     Inherits TableHeader
 
+    ''' <summary>A column as the collection editor adds it.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>A column read back from the stream, as TableHeader writes it.</summary>
+    Public Sub New(inputStream As IO.Stream)
+        MyBase.New(inputStream)
+    End Sub
+
 #Region "   Fields"
 
     ''' <summary>

@@ -13,6 +13,15 @@ Public Class PerRingSetTableHeader
     Inherits TableHeader
     Implements ICustomTypeDescriptor
 
+    ''' <summary>A column as the collection editor adds it.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>A column read back from the stream, as TableHeader writes it.</summary>
+    Public Sub New(inputStream As IO.Stream)
+        MyBase.New(inputStream)
+    End Sub
+
     Private _expression As NCalc.Expression
     Private _customEvaluationFailed As Boolean
     Private _failureMessage As String

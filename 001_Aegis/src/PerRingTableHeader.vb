@@ -20,6 +20,15 @@ Public Class PerRingTableHeader
     Inherits TableHeader
     Implements ICustomTypeDescriptor
 
+    ''' <summary>A column as the collection editor adds it.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>A column read back from the stream, as TableHeader writes it.</summary>
+    Public Sub New(inputStream As IO.Stream)
+        MyBase.New(inputStream)
+    End Sub
+
     ''' <summary>
     ''' This must match the name of the ColumnValue property.
     ''' </summary>

@@ -12,6 +12,15 @@ Imports UUBase.Common.Utility
 Public Class PerScenarioTableHeader
     Inherits TableHeader
     Implements ICustomTypeDescriptor
+
+    ''' <summary>A column as the collection editor adds it.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>A column read back from the stream, as TableHeader writes it.</summary>
+    Public Sub New(inputStream As IO.Stream)
+        MyBase.New(inputStream)
+    End Sub
     Public Const COLUMN_VALUE_PROPERTY_IDENTIFIER As String = "ColumnValue"
 
     Public Property ColumnValue As TableField

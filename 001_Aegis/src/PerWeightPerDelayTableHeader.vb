@@ -11,6 +11,15 @@ Public Class PerWeightPerDelayTableHeader
     Inherits TableHeader
     Implements ICustomTypeDescriptor
 
+    ''' <summary>A column as the collection editor adds it.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>A column read back from the stream, as TableHeader writes it.</summary>
+    Public Sub New(inputStream As IO.Stream)
+        MyBase.New(inputStream)
+    End Sub
+
 #Region "Column Properties"
 
 #Region "Column Names"

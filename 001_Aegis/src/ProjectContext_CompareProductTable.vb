@@ -6,6 +6,12 @@ Public Class ProjectContext_CompareProductTable
     Public Sub New()
         MyBase.New(True)
     End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
     ''' <summary>
     ''' Gets the headers for the table
     ''' </summary>

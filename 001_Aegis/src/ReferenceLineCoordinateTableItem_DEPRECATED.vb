@@ -14,6 +14,11 @@ Public Class ReferenceLineCoordinateTableItem_DEPRECATED
         ReadFromStream(inputStream)
     End Sub
 
+    ''' <summary>Its headers are read back as PerReferenceLineCoordinateTableHeader_DEPRECATED, as it casts them.</summary>
+    Public Overrides Sub ReadFromStream(inputStream As IO.Stream)
+        ReadFromStreamAndReadHeaders(inputStream, GetType(PerReferenceLineCoordinateTableHeader_DEPRECATED))
+    End Sub
+
     <Editor(GetType(PerReferenceLineCoordinateTableHeader_DEPRECATED.CollectionEditor), GetType(System.Drawing.Design.UITypeEditor))>
     Public ReadOnly Property Columns As UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of TableHeader)
         Get

@@ -35,13 +35,10 @@ Partial Public Class Report
         Read(inputStream)
     End Sub
 
-    ''' <summary>A copy of the report, pages included; a template stays a template.</summary>
+    ''' <summary>A report of the source's type, paper, name and settings, without its pages (RecoverReportTemplate adds them); a template stays a template.</summary>
     Public Sub New(source As Report)
         Me.New()
         CopyFrom(source, source.Template)
-        For Each page As ReportPage In source
-            Add(page.Clone())
-        Next
     End Sub
 
     ''' <summary>The project report the template makes: each of its pages once, for the project.</summary>

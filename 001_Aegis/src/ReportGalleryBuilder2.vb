@@ -65,7 +65,7 @@ Public Class ReportGalleryBuilder2
 
     ''' <summary>Saves a copy of the template among the templates of its type, under a new file name.</summary>
     Protected Overrides Sub SaveFileToFolder(item As Report)
-        ReportBinarySaveFactory.SaveReportTemplateOfType(New Report(item), _reportType, False, String.Empty)
+        ReportBinarySaveFactory.SaveReportTemplateOfType(item.Clone, _reportType, False, String.Empty)
         UpdateCollection()
     End Sub
 

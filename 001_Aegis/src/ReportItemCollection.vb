@@ -158,7 +158,8 @@ Partial Public Class ReportItemCollection
         GetType(VODGraphItem_DEPRECATED),
         GetType(WeightPerDelayTable),
         GetType(PrimerTableItem),
-        GetType(DispersantScheduleTableViewItem)
+        GetType(DispersantScheduleTableViewItem),
+        GetType(ScenarioContext_AllCostItemsTable)
         }
 #End Region
 

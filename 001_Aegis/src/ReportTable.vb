@@ -14,6 +14,11 @@ Public Class PerReferenceLineInfoTableHeader
 
 	End Sub
 
+	''' <summary>A column read back from the stream, as TableHeader writes it.</summary>
+	Public Sub New(inputStream As IO.Stream)
+		MyBase.New(inputStream)
+	End Sub
+
 
 	''' <summary>
 	''' Gets or sets the kind of data that the column is meant to display. Setting this automatically sets the unit prefix/postfix setting for the column.
@@ -296,6 +301,11 @@ Public Class ReferenceLineInfoTable
     Public Sub New(inputStream As IO.Stream)
         Me.New()
         ReadFromStream(inputStream)
+    End Sub
+
+    ''' <summary>Its headers are read back as PerReferenceLineInfoTableHeader, as it casts them.</summary>
+    Public Overrides Sub ReadFromStream(inputStream As IO.Stream)
+        ReadFromStreamAndReadHeaders(inputStream, GetType(PerReferenceLineInfoTableHeader))
     End Sub
 
 	Private _context As IReportItem.ItemContext

@@ -9,10 +9,20 @@ Imports calmeZo.Utilities.Serialization.Binary
 Public Class RichTextItem
     Inherits ReportItemWithContext
 
-    Private _richTextBox As ExtendedRichTextBox
+    Private _richTextBox As New ExtendedRichTextBox()
     Private _metaFile As Imaging.Metafile
 
-    Private _symbolResolver As SymbolResolver
+    Private _symbolResolver As New SymbolResolver(True)
+
+    ''' <summary>An empty rich text, as a paste makes it.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
 
     Private _CURRENT_VERSION As Integer = 1
 

@@ -3,6 +3,22 @@ Imports UUBase
 
 Public Class RingSetPropertiesItem
     Inherits CustomTableItem
+
+    ''' <summary>The item as the report editor's menus insert it.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
+    ''' <summary>Its headers are read back as PerRingSetTableHeader, as it casts them.</summary>
+    Public Overrides Sub ReadFromStream(inputStream As IO.Stream)
+        ReadFromStreamAndReadHeaders(inputStream, GetType(PerRingSetTableHeader))
+    End Sub
+
     Protected Overrides Sub populate()
 
         ' When either is missing, the table becomes a single one-cell message row and the base

@@ -9,6 +9,22 @@ Imports UUBase.Common.Sorting.TableSortOptions
 
 Public Class RingPropertiesItem
     Inherits CustomTableItem
+
+    ''' <summary>The item as the report editor's menus insert it.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
+    ''' <summary>Its headers are read back as PerRingTableHeader, as it casts them.</summary>
+    Public Overrides Sub ReadFromStream(inputStream As IO.Stream)
+        ReadFromStreamAndReadHeaders(inputStream, GetType(PerRingTableHeader))
+    End Sub
+
     Protected Overrides Sub populate()
         If Not _ring Is Nothing And _project IsNot Nothing Then
 
@@ -68,6 +84,17 @@ Public Class RingTableItem
 
     Public Sub New()
         MyBase.New(True)
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
+    ''' <summary>Its headers are read back as PerRingTableHeader, as it casts them.</summary>
+    Public Overrides Sub ReadFromStream(inputStream As IO.Stream)
+        ReadFromStreamAndReadHeaders(inputStream, GetType(PerRingTableHeader))
     End Sub
 
 

@@ -11,6 +11,12 @@ Partial Public Class RingsetContext_ProductTable
         MyBase.New(True)
     End Sub
 
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
     Protected Overrides Function GetHeader() As String()
         Dim header(_headers.Count - 1) As String
         For i = 0 To _headers.Count - 1

@@ -5,6 +5,16 @@ Imports UUBase
 Public Class ScenarioPropertiesItem
     Inherits CustomTableItem
 
+    ''' <summary>The item as the report editor's menus insert it.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
     Public Overrides Sub ReadFromStream(inputStream As Stream)
         ' Stored headers are read back as PerScenarioTableHeader, which keeps the cast in
         ' populate valid for loaded items.

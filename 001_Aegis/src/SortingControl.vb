@@ -185,6 +185,15 @@ Public Class LegendTableHeader
     Inherits TableHeader
     Implements ICustomTypeDescriptor
 
+    ''' <summary>A column as the collection editor adds it.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>A column read back from the stream, as TableHeader writes it.</summary>
+    Public Sub New(inputStream As IO.Stream)
+        MyBase.New(inputStream)
+    End Sub
+
     Public Const COLUMN_VALUE_PROPERTY_IDENTIFIER As String = "ColumnValue"
 
 
@@ -387,9 +396,8 @@ Public Class LegendTableHeader
         End Sub
 
         Protected Overrides Function CreateNewItemTypes() As Type()
-            ' New items created by this editor are plain TableHeader objects, not
-            ' LegendTableHeader.
-            Return New Type(0) {GetType(TableHeader)}
+            ' The legend table casts its columns to LegendTableHeader (TableHeader itself can't be made).
+            Return New Type(0) {GetType(LegendTableHeader)}
         End Function
     End Class
 

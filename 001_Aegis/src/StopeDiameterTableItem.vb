@@ -22,6 +22,17 @@ Partial Public Class StopeDiameterTableItem
     Public Sub New()
         MyBase.New(True)
     End Sub
+
+    ''' <summary>The item read from the stream (as the report page reads its items).</summary>
+    Public Sub New(inputStream As IO.Stream)
+        Me.New()
+        ReadFromStream(inputStream)
+    End Sub
+
+    ''' <summary>Its headers are read back as PerStopeDiameterTableHeader, as it casts them.</summary>
+    Public Overrides Sub ReadFromStream(inputStream As IO.Stream)
+        ReadFromStreamAndReadHeaders(inputStream, GetType(PerStopeDiameterTableHeader))
+    End Sub
 #Region " Public properties "
 
     ''' <summary>
@@ -148,6 +159,15 @@ End Class
 Public Class PerStopeDiameterTableHeader
     Inherits TableHeader
     Implements ICustomTypeDescriptor
+
+    ''' <summary>A column as the collection editor adds it.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>A column read back from the stream, as TableHeader writes it.</summary>
+    Public Sub New(inputStream As IO.Stream)
+        MyBase.New(inputStream)
+    End Sub
 
     <TypeConverter(GetType(UUBase.LocalizableEnumDescriptionTypeConverter))>
     Public Enum TableField

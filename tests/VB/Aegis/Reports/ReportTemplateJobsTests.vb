@@ -16,34 +16,65 @@ Namespace Aegis.Reports
         Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
 
         ''' <summary>The scenario report gallery opened: its entries as its drop-down lists them.</summary>
-        Private Shared Function OpenGallery(window As MainWindow.RibbonWindow) As List(Of ButtonItem)
+        Friend Shared Function OpenGallery(window As MainWindow.RibbonWindow) As List(Of ButtonItem)
             Dim button = window.Item(Of ButtonItem)("addScenarioReportButton")
             DirectCast(GetType(ButtonItem).GetField("PopupOpen", Flags).GetValue(button), EventHandler).Invoke(button, EventArgs.Empty)
             Return button.SubItems.OfType(Of ButtonItem)().ToList()
         End Function
 
-        Private Shared Function EditorItem(editor As Form, name As String) As ButtonItem
+        ''' <summary>The gallery's New entry (the one without a template).</summary>
+        Friend Shared Function NewTemplate(window As MainWindow.RibbonWindow) As ButtonItem
+            Return OpenGallery(window).Single(Function(b) TypeOf b.Tag Is Tuple(Of Global.Aegis.Report, Object) AndAlso DirectCast(b.Tag, Tuple(Of Global.Aegis.Report, Object)).Item1 Is Nothing)
+        End Function
+
+        ''' <summary>Saves the template in the editor under the name typed in the dialog its Save opens.</summary>
+        Friend Shared Sub SaveAs(editor As Form, name As String)
+            ModalDialogs.Answer(Function(f) TypeOf f Is Global.Aegis.IdAndDescriptionDialog2,
+                                Sub(dialog)
+                                    MainWindow.RingSetCreationTests.TypeInto(dialog.Controls.Find("idStromaTextbox", True).Single(), name)
+                                    DirectCast(dialog.Controls.Find("okButton", True).Single(), ButtonX).PerformClick()
+                                End Sub)
+            EditorItem(editor, "btn_save").RaiseClick()
+        End Sub
+
+        Friend Shared Function EditorItem(editor As Form, name As String) As ButtonItem
             Return DirectCast(editor.GetType().GetProperty(name, Flags).GetValue(editor), ButtonItem)
         End Function
 
-        ''' <summary>Picks an item from the editor's menu and clicks the page where it goes.</summary>
-        Private Shared Sub Place(editor As Form, menuItem As String, at As Point)
+        ''' <summary>Picks an item from the editor's menu and clicks the page where it goes (a line's points one after another).</summary>
+        Friend Shared Sub Place(editor As Form, menuItem As String, ParamArray at As Point())
             EditorItem(editor, menuItem).RaiseClick()
             Dim page = MainWindow.RibbonWindow.Inner(Of Global.Aegis.ReportPageEditor)(editor)
-            Dim click As New MouseEventArgs(MouseButtons.Left, 1, at.X, at.Y, 0)
-            GetType(Control).GetMethod("OnMouseDown", Flags).Invoke(page, {click})
-            GetType(Control).GetMethod("OnMouseUp", Flags).Invoke(page, {click})
+            For Each point In at
+                Dim click As New MouseEventArgs(MouseButtons.Left, 1, point.X, point.Y, 0)
+                GetType(Control).GetMethod("OnMouseDown", Flags).Invoke(page, {click})
+                GetType(Control).GetMethod("OnMouseUp", Flags).Invoke(page, {click})
+            Next
         End Sub
 
         ''' <summary>The items of the report's pages, as the scenario keeps it.</summary>
-        Private Shared Function Items(report As Global.Aegis.BinaryReport) As String()
+        Friend Shared Function Items(report As Global.Aegis.BinaryReport) As String()
             Using pages = report.RehydrateReport()
                 Return pages.SelectMany(Function(p) p).Select(Function(i) i.GetType().Name).ToArray()
             End Using
         End Function
 
+        ''' <summary>Deletes the scenario templates saved since the folder held the files given.</summary>
+        Friend Shared Sub DeleteTemplatesSince(before As String())
+            For Each file In IO.Directory.GetFiles(Global.Aegis.ProjectConstants.ScenarioReportPath).Except(before)
+                IO.File.Delete(file)
+            Next
+        End Sub
+
+        ''' <summary>The project tree, brought up to date, and a height within the row of the report named.</summary>
+        Friend Shared Function ReportRow(window As MainWindow.RibbonWindow, name As String) As (Tree As AdvTree, Y As Integer)
+            Application.RaiseIdle(EventArgs.Empty)
+            Dim tree = MainWindow.RibbonWindow.Inner(Of AdvTree)(window.Main.Controls.Find("ProjectTreeControl", True).Single())
+            Return (tree, Costs.CostModelManagerJobsTests.RowY(tree, Project.ProjectFilesJobsTests.Rows(tree.Nodes).Single(Function(n) n.Text = name)))
+        End Function
+
         ''' <summary>Runs the command, answering the report editor it opens with the edit given, then closing it.</summary>
-        Private Shared Sub InEditor(command As Action, edit As Action(Of Form))
+        Friend Shared Sub InEditor(command As Action, edit As Action(Of Form))
             ModalDialogs.Answer(Function(f) TypeOf f Is Global.Aegis.ReportEditor,
                                 Sub(editor)
                                     edit(editor)
@@ -54,25 +85,19 @@ Namespace Aegis.Reports
 
         <Fact>
         Public Sub ATemplateMadeInTheGalleryAddsAReportThatIsEditedAndDeletedFromTheTree()
-            Dim folder = Global.Aegis.ProjectConstants.ScenarioReportPath
-            Dim before = IO.Directory.GetFiles(folder)
+            Dim before = IO.Directory.GetFiles(Global.Aegis.ProjectConstants.ScenarioReportPath)
             Try
                 ' Deleting a report is refused in read-only mode, which a designer licence lifts (held in the test, not made by the start).
                 Using window As New MainWindow.RibbonWindow(New Global.UUBase.Licensing.Entities.AegisLicense() With {.CurrentDesignerLicense = New Global.UUBase.Licensing.Entities.AegisLicense.DesignerOptions() With {.Basic = True}})
                     Dim scenario = window.Settings.ActiveProject.ActiveScenario
                     Dim saveBefore = True, saveAfter = False
-                    InEditor(Sub() OpenGallery(window).Single(Function(b) TypeOf b.Tag Is Tuple(Of Global.Aegis.Report, Object) AndAlso DirectCast(b.Tag, Tuple(Of Global.Aegis.Report, Object)).Item1 Is Nothing).RaiseClick(),
+                    InEditor(Sub() NewTemplate(window).RaiseClick(),
                              Sub(editor)
                                  saveBefore = EditorItem(editor, "btn_save").Enabled
                                  Place(editor, "mi_scenario_explosive_table", New Point(50, 50))
                                  Place(editor, "mi_item_text", New Point(50, 300))
                                  saveAfter = EditorItem(editor, "btn_save").Enabled
-                                 ModalDialogs.Answer(Function(f) TypeOf f Is Global.Aegis.IdAndDescriptionDialog2,
-                                                     Sub(dialog)
-                                                         MainWindow.RingSetCreationTests.TypeInto(dialog.Controls.Find("idStromaTextbox", True).Single(), "Stope sheet")
-                                                         DirectCast(dialog.Controls.Find("okButton", True).Single(), ButtonX).PerformClick()
-                                                     End Sub)
-                                 EditorItem(editor, "btn_save").RaiseClick()
+                                 SaveAs(editor, "Stope sheet")
                              End Sub)
                     Assert.Equal({False, True}, {saveBefore, saveAfter})
 
@@ -85,20 +110,15 @@ Namespace Aegis.Reports
                     Assert.Equal({"ProjectTableItem", "TextItem", "TextItem"}, Items(scenario.BinaryReports.Single()))
 
                     ' The project tree shows it under the scenario.
-                    Application.RaiseIdle(EventArgs.Empty)
-                    Dim tree = MainWindow.RibbonWindow.Inner(Of AdvTree)(window.Main.Controls.Find("ProjectTreeControl", True).Single())
-                    Dim row = Project.ProjectFilesJobsTests.Rows(tree.Nodes).Single(Function(n) n.Text = "Stope sheet")
-                    Dim y = Costs.CostModelManagerJobsTests.RowY(tree, row)
+                    Dim row = ReportRow(window, "Stope sheet")
 
                     ' Its row's Delete takes it out of the scenario.
-                    GetType(Control).GetMethod("OnMouseUp", Flags).Invoke(tree, {New MouseEventArgs(MouseButtons.Right, 1, 30, y, 0)})
-                    DirectCast(tree.ContextMenuBar.Items(0), ButtonItem).SubItems.OfType(Of ButtonItem)().Single(Function(i) i.Text = "Delete").RaiseClick()
+                    GetType(Control).GetMethod("OnMouseUp", Flags).Invoke(row.Tree, {New MouseEventArgs(MouseButtons.Right, 1, 30, row.Y, 0)})
+                    DirectCast(row.Tree.ContextMenuBar.Items(0), ButtonItem).SubItems.OfType(Of ButtonItem)().Single(Function(i) i.Text = "Delete").RaiseClick()
                     Assert.Empty(scenario.BinaryReports)
                 End Using
             Finally
-                For Each file In IO.Directory.GetFiles(folder).Except(before)
-                    IO.File.Delete(file)
-                Next
+                DeleteTemplatesSince(before)
             End Try
         End Sub
 
