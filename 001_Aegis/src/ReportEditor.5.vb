@@ -21,6 +21,7 @@ Partial Public Class ReportEditor
     ' The one of these that keeps the report's saved form (by the report's type); with none, the
     ' active project keeps it (SaveReportAsProject).
     Private m_ringset_binary As UIInterfaces.IBinaryReportsCollection
+    Private m_blast_binary As UIInterfaces.IBinaryReportsCollection
     Private m_scenario_binary As UIInterfaces.IBinaryReportsCollection
     Private m_Project_binary As UIInterfaces.IBinaryReportsCollection
 
@@ -42,6 +43,8 @@ Partial Public Class ReportEditor
             Select Case report.Type
                 Case Report.ReportType.RingSetReport
                     m_ringset_binary = ringSet
+                Case Report.ReportType.BlastReport
+                    m_blast_binary = blast
                 Case Report.ReportType.ScenarioReport
                     m_scenario_binary = scenario
                 Case Report.ReportType.ProjectReport

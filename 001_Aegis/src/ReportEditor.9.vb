@@ -211,10 +211,11 @@ Partial Public Class ReportEditor
         ' the scenario's over the ring set's.
         Dim reports As IList(Of BinaryReport) = Nothing
         If m_ringset_binary IsNot Nothing Then reports = m_ringset_binary.BinaryReports
+        If m_blast_binary IsNot Nothing Then reports = m_blast_binary.BinaryReports
         If m_scenario_binary IsNot Nothing Then reports = m_scenario_binary.BinaryReports
         If m_Project_binary IsNot Nothing Then reports = m_Project_binary.BinaryReports
-        ' The active project is used only when no ring set, scenario or project binary was given.
-        If m_ringset_binary Is Nothing AndAlso m_scenario_binary Is Nothing Then
+        ' The active project is used only when no ring set, blast, scenario or project binary was given.
+        If m_ringset_binary Is Nothing AndAlso m_blast_binary Is Nothing AndAlso m_scenario_binary Is Nothing Then
             If m_Project_binary Is Nothing AndAlso _global IsNot Nothing AndAlso _global.ActiveProject IsNot Nothing Then
                 reports = _global.ActiveProject.BinaryReports
             End If

@@ -15,16 +15,16 @@ Namespace Aegis.Reports
 
         Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
 
-        ''' <summary>The scenario report gallery opened: its entries as its drop-down lists them.</summary>
-        Friend Shared Function OpenGallery(window As MainWindow.RibbonWindow) As List(Of ButtonItem)
-            Dim button = window.Item(Of ButtonItem)("addScenarioReportButton")
+        ''' <summary>The scenario report gallery (or the one on the button named) opened: its entries as its drop-down lists them.</summary>
+        Friend Shared Function OpenGallery(window As MainWindow.RibbonWindow, Optional name As String = "addScenarioReportButton") As List(Of ButtonItem)
+            Dim button = window.Item(Of ButtonItem)(name)
             DirectCast(GetType(ButtonItem).GetField("PopupOpen", Flags).GetValue(button), EventHandler).Invoke(button, EventArgs.Empty)
             Return button.SubItems.OfType(Of ButtonItem)().ToList()
         End Function
 
         ''' <summary>The gallery's New entry (the one without a template).</summary>
-        Friend Shared Function NewTemplate(window As MainWindow.RibbonWindow) As ButtonItem
-            Return OpenGallery(window).Single(Function(b) TypeOf b.Tag Is Tuple(Of Global.Aegis.Report, Object) AndAlso DirectCast(b.Tag, Tuple(Of Global.Aegis.Report, Object)).Item1 Is Nothing)
+        Friend Shared Function NewTemplate(window As MainWindow.RibbonWindow, Optional name As String = "addScenarioReportButton") As ButtonItem
+            Return OpenGallery(window, name).Single(Function(b) TypeOf b.Tag Is Tuple(Of Global.Aegis.Report, Object) AndAlso DirectCast(b.Tag, Tuple(Of Global.Aegis.Report, Object)).Item1 Is Nothing)
         End Function
 
         ''' <summary>Saves the template in the editor under the name typed in the dialog its Save opens.</summary>
@@ -59,9 +59,9 @@ Namespace Aegis.Reports
             End Using
         End Function
 
-        ''' <summary>Deletes the scenario templates saved since the folder held the files given.</summary>
-        Friend Shared Sub DeleteTemplatesSince(before As String())
-            For Each file In IO.Directory.GetFiles(Global.Aegis.ProjectConstants.ScenarioReportPath).Except(before)
+        ''' <summary>Deletes the scenario templates (or those in the folder given) saved since the folder held the files given.</summary>
+        Friend Shared Sub DeleteTemplatesSince(before As String(), Optional folder As String = Nothing)
+            For Each file In IO.Directory.GetFiles(If(folder, Global.Aegis.ProjectConstants.ScenarioReportPath)).Except(before)
                 IO.File.Delete(file)
             Next
         End Sub
