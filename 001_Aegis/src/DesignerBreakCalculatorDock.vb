@@ -94,7 +94,7 @@ Public Class DesignerBreakCalculatorDock
     End Function
 
     Private Sub AddPage(title As String, content As Control)
-        Dim page As New TabPage(title)
+        Dim page As New TabPage(title) With {.AutoScroll = True, .AutoScrollMinSize = content.Size}
         page.Controls.Add(content)
         _pages.TabPages.Add(page)
         _pages.SelectedTab = page

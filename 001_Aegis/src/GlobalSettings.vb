@@ -728,6 +728,7 @@ Public Class GlobalSettings
 
 	End Sub
 	Public Sub SaveRecentBreakCalculators()
+		IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(RecentBreakCalculatorsFile))
 		Using aegis_settings_file_stream As New FileStream(RecentBreakCalculatorsFile, FileMode.OpenOrCreate)
 			Dim binary_writer As New BinaryWriter(aegis_settings_file_stream)
 
@@ -744,7 +745,7 @@ Public Class GlobalSettings
 #Region "Loading"
 
 	''' <summary>
-	''' Loads the settings files (machine, user, recent projects and license settings).
+	''' Loads the settings files (machine, user, recent projects, license settings and recent break workbooks).
 	''' </summary>
 	''' <remarks></remarks>
 	Public Sub LoadSettings()
@@ -808,6 +809,7 @@ Public Class GlobalSettings
 		Catch ex As Exception
 			IO.File.Delete(LicenseSettingsFileLocation)
 		End Try
+		LoadRecentBreakCalculators()
 
 	End Sub
 

@@ -50,6 +50,8 @@ Partial Public Class UnitChargeCalculatorView
         InitializeComponent()
         ResetUnits()
         WireUpControls()
+        cbo_explosive.SelectedExplosive = Me.Controller.SelectedExplosive
+        cbo_rock.SelectedRock = Me.Controller.SelectedRock
         BindElementsToController()
     End Sub
 
