@@ -50,6 +50,8 @@ Public Class BreakController
     End Property
 
     Private _breakRadius As Double
+    ''' <summary>Raised with PropertyChanged: the break radius box follows it (Mono's bindings follow a property's own Changed event).</summary>
+    Public Event BreakRadiusChanged As EventHandler
     Public ReadOnly Property BreakRadius As Double
         Get
             Return _breakRadius
@@ -490,6 +492,7 @@ Public Class BreakController
         _breakRadius = value
         AllowOverlapEdits = Not Double.IsNaN(_breakRadius)
         OnPropertyChanged(PI_BREAK_RADIUS)
+        RaiseEvent BreakRadiusChanged(Me, EventArgs.Empty)
     End Sub
 
     Private Sub UpdatePrivateFields(ByVal basicPattern As BasicPattern, ByVal rock As Rock, ByVal explosive As LoadedExplosive)

@@ -30,6 +30,16 @@ Public Class OverlapCalculatorController
 
     Public Event CalculationUpdated As EventHandler
 
+    ''' <summary>
+    ''' Raised with PropertyChanged for the values the calculation sets: the view's boxes follow these (Mono's bindings
+    ''' follow a property's own Changed event, not PropertyChanged).
+    ''' </summary>
+    Public Event SpacingChanged As EventHandler
+    Public Event BurdenChanged As EventHandler
+    Public Event SpacingOverlapChanged As EventHandler
+    Public Event BurdenOverlapChanged As EventHandler
+    Public Event StaggeredChanged As EventHandler
+
 #End Region
 
 #Region " Private Variables "
@@ -100,6 +110,7 @@ Public Class OverlapCalculatorController
             End If
 
             Me.OnPropertyChanged(NameOf(Spacing))
+            RaiseEvent SpacingChanged(Me, EventArgs.Empty)
         End Set
     End Property
 
@@ -116,6 +127,7 @@ Public Class OverlapCalculatorController
             End If
 
             Me.OnPropertyChanged(NameOf(Burden))
+            RaiseEvent BurdenChanged(Me, EventArgs.Empty)
         End Set
     End Property
 
@@ -134,6 +146,7 @@ Public Class OverlapCalculatorController
             End If
 
             Me.OnPropertyChanged(NameOf(SpacingOverlap))
+            RaiseEvent SpacingOverlapChanged(Me, EventArgs.Empty)
         End Set
     End Property
 
@@ -152,6 +165,7 @@ Public Class OverlapCalculatorController
             End If
 
             Me.OnPropertyChanged(NameOf(BurdenOverlap))
+            RaiseEvent BurdenOverlapChanged(Me, EventArgs.Empty)
         End Set
     End Property
 
@@ -237,6 +251,7 @@ Public Class OverlapCalculatorController
             m_staggered = value
 
             Me.OnPropertyChanged(NameOf(Staggered))
+            RaiseEvent StaggeredChanged(Me, EventArgs.Empty)
         End Set
     End Property
 

@@ -10,7 +10,7 @@ Partial Public Class StrengthVariationGrid : Inherits StromaGrid : Implements IP
     '''<summary>
     ''' Show Break Zone
     '''</summary>
-    Private _showBreakRadii As Boolean
+    Private _showBreakRadii As Boolean = True
     '''<summary>
     ''' Show Breakage
     '''</summary>
@@ -26,19 +26,19 @@ Partial Public Class StrengthVariationGrid : Inherits StromaGrid : Implements IP
     '''<summary>
     ''' Show Crush
     '''</summary>
-    Private _showCrushZone As Boolean
+    Private _showCrushZone As Boolean = True
     '''<summary>
     ''' Show Shatter
     '''</summary>
-    Private _showShatterZone As Boolean
+    Private _showShatterZone As Boolean = True
     '''<summary>
     ''' Show Break
     '''</summary>
-    Private _showMinimumBreakZone As Boolean
+    Private _showMinimumBreakZone As Boolean = True
     '''<summary>
     ''' Show In-situ
     '''</summary>
-    Private _showMaximumBreakZone As Boolean
+    Private _showMaximumBreakZone As Boolean = True
     '''<summary>
     ''' Show Pattern
     '''</summary>

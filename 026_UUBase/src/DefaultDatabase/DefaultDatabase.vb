@@ -37,9 +37,10 @@ Namespace DefaultDatabase
             packaged.ChargeDiameters.Add(New ExplosiveChargeDiameter(0.04, 5000))
             Add(db.Explosives, packaged)
 
-            Add(db.Rocks, Rock("Granite", "Granite", 2.65, 5500, 3200, 180, 12, 70))
-            Add(db.Rocks, Rock("Limestone", "Limestone", 2.6, 4800, 2700, 100, 8, 60))
-            Add(db.Rocks, Rock("Sulphide ore", "Massive sulphide ore", 3.8, 5800, 3300, 140, 10, 65))
+            ' Strengths in MPa: static compressive and tensile, then dynamic (under blast loading) compressive and tensile.
+            Add(db.Rocks, Rock("Granite", "Granite", 2.65, 5500, 3200, 180, 12, 360, 36, 70))
+            Add(db.Rocks, Rock("Limestone", "Limestone", 2.6, 4800, 2700, 100, 8, 200, 24, 60))
+            Add(db.Rocks, Rock("Sulphide ore", "Massive sulphide ore", 3.8, 5800, 3300, 140, 10, 280, 30, 65))
 
             Add(db.Primers, New Primer("CB-150", "Cast booster 150 g", 0.09, 0.035, 0.15) With {.DetonationVelocity = 7000, .Capwells = 1})
             Add(db.Primers, New Primer("CB-400", "Cast booster 400 g", 0.12, 0.05, 0.4) With {.DetonationVelocity = 7000, .Capwells = 2})
@@ -74,8 +75,8 @@ Namespace DefaultDatabase
                 .IsBulkProduct = bulk, .IsWaterResistant = waterResistant, .IsPrimerRequired = True, .RequiredPrimerWeight = primerWeight}
         End Function
 
-        Private Function Rock(id As String, name As String, density As Double, vp As Double, vs As Double, ucs As Double, uts As Double, rmr As Double) As Rock
-            Dim r As New Rock(id, name, density, vp, vs, ucs, uts) With {.RMR = rmr}
+        Private Function Rock(id As String, name As String, density As Double, vp As Double, vs As Double, ucs As Double, uts As Double, dcs As Double, dts As Double, rmr As Double) As Rock
+            Dim r As New Rock(id, name, density, vp, vs, ucs, uts) With {.DynamicCompressiveStrength = dcs, .DynamicTensileStrength = dts, .RMR = rmr}
             Common.Core.Rock.UpdateCalculations(r)
             Return r
         End Function

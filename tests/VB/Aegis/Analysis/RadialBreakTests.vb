@@ -3,8 +3,7 @@ Namespace Aegis.Analysis
     ''' <summary>
     ''' The break workbook's radial break calculation (BreakController, the controller of its BreakControl): an
     ''' explosive of the database in a rock, a hole diameter and a pattern give the break radius, taken where
-    ''' the explosion's stress falls to the rock's dynamic tensile strength. (The database's rocks hold no
-    ''' dynamic strengths, so the test gives its rock one.)
+    ''' the explosion's stress falls to the rock's dynamic tensile strength.
     ''' </summary>
     Public Class RadialBreakTests
 
