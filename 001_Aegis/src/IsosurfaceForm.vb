@@ -107,7 +107,7 @@ Public Class IsosurfaceForm
     ''' The iso-distance, resolution and colour the window had when last closed with OK (kept in
     ''' the settings' string map under the window's name); on first use a distance of 2 and a
     ''' resolution of 1, as the rings' isosurface window starts, and the colour of the blast's break
-    ''' mesh.
+    ''' mesh, else the rings' window's first colour (165, 42, 42).
     ''' </summary>
     Private Sub InitializeProperties(form As Form, blast As Blast)
         _isoDistancePropertyName = form.Name & "." & ISO_DISTANCE_PROPERTY_IDENTIFIER
@@ -125,8 +125,8 @@ Public Class IsosurfaceForm
            _global.StringMap.TryGetValue(_colorGPropertyName, stored) AndAlso Byte.TryParse(stored, g) AndAlso
            _global.StringMap.TryGetValue(_colorBPropertyName, stored) AndAlso Byte.TryParse(stored, b) Then
             Color = System.Drawing.Color.FromArgb(r, g, b)
-        ElseIf blast?.BreakMesh IsNot Nothing Then
-            Color = blast.BreakMesh.Color
+        Else
+            Color = If(blast?.BreakMesh?.Color, System.Drawing.Color.FromArgb(165, 42, 42))
         End If
     End Sub
 

@@ -263,9 +263,9 @@ Partial Public Class RingSet
         If newbie.Ring Is Nothing Then ReDrill(newbie, cancellationToken, True, False)
 
         ' Naming runs after the redrill and uses the ReferencePoint at that point. An existing Id
-        ' is never replaced.
+        ' is never replaced, and the name is one the set doesn't hold yet.
         If String.IsNullOrEmpty(newbie.Id) AndAlso _ringNamingConvention IsNot Nothing Then
-            newbie.Id = _ringNamingConvention.GetNextName(newbie.ReferencePoint)
+            newbie.Id = _ringNamingConvention.GetUniqueNextName(newbie.ReferencePoint, RingEntities.Select(Function(r) r.Id))
         End If
 
         If Scenario IsNot Nothing AndAlso Scenario.Project IsNot Nothing Then

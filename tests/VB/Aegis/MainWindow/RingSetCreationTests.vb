@@ -170,6 +170,18 @@ Namespace Aegis.MainWindow
             End Try
         End Function
 
+        ''' <summary>The set of as many rings as the limit typed, named Stope A in the window, made by OK; the active set.</summary>
+        Private Function LimitedRingSet(limit As String) As Global.Aegis.RingSet
+            Dim window = Generate("createRingSetButton", Sub(w)
+                                                             Dim placement = Tab(w, 1)
+                                                             Find(Of DevComponents.DotNetBar.Controls.CheckBoxX)(placement, "ringLimitCheckBox").Checked = True
+                                                             TypeInto(Find(Of Control)(placement, "ringLimitDoubleUnitInput"), limit)
+                                                             Find(Of Control)(w, "ringSetNameTextbox").Text = "Stope A"
+                                                         End Sub)
+            Find(Of Button)(window, "okButton").PerformClick()
+            Return _settings.ActiveProject.ActiveScenario.ActiveRingSet
+        End Function
+
         ''' <summary>A tab of the window (1 ring placement, 2 holes), shown as the user clicks it; its panel.</summary>
         Private Shared Function Tab(window As Form, index As Integer) As Control
             Dim tabs = Find(Of SuperTabControl)(window, "mainTabControl")
@@ -223,22 +235,15 @@ Namespace Aegis.MainWindow
 
         <Fact>
         Public Sub AppendedRingsContinueTheActiveRingSetAlongItsLineAtTheBurdenTyped()
-            Dim window = Generate("createRingSetButton", Sub(w)
-                                                             Dim placement = Tab(w, 1)
-                                                             Find(Of DevComponents.DotNetBar.Controls.CheckBoxX)(placement, "ringLimitCheckBox").Checked = True
-                                                             TypeInto(Find(Of Control)(placement, "ringLimitDoubleUnitInput"), "2")
-                                                             Find(Of Control)(w, "ringSetNameTextbox").Text = "Stope A"
-                                                         End Sub)
-            Find(Of Button)(window, "okButton").PerformClick()
-            Dim ringSet = _settings.ActiveProject.ActiveScenario.ActiveRingSet
+            Dim ringSet = LimitedRingSet("2")
             ' The window opens on the set's line and the last layout (two rings), generating them; once they show, 8 ft
             ' between rings and a limit of three are typed.
-            window = Generate("appendRingsMenuItem", Sub(w) Return,
-                              Sub(w)
-                                  Dim placement = Tab(w, 1)
-                                  TypeInto(Find(Of Control)(placement, "burdenUnitNumericDisplayTextbox"), "8")
-                                  TypeInto(Find(Of Control)(placement, "ringLimitDoubleUnitInput"), "3")
-                              End Sub)
+            Dim window = Generate("appendRingsMenuItem", Sub(w) Return,
+                                  Sub(w)
+                                      Dim placement = Tab(w, 1)
+                                      TypeInto(Find(Of Control)(placement, "burdenUnitNumericDisplayTextbox"), "8")
+                                      TypeInto(Find(Of Control)(placement, "ringLimitDoubleUnitInput"), "3")
+                                  End Sub)
             Find(Of Button)(window, "okButton").PerformClick()
             Assert.Same(ringSet, _settings.ActiveProject.ActiveScenario.RingSets.Single())
             Assert.Equal(Enumerable.Range(1, 5).Select(Function(i) i.ToString()), ringSet.RingEntities.Select(Function(r) r.Id))
@@ -248,13 +253,7 @@ Namespace Aegis.MainWindow
 
         <Fact>
         Public Sub RightClickInTheRingViewOpensTheRingsMenuWhoseAddHoleAddsANamedHole()
-            Dim window = Generate("createRingSetButton", Sub(w)
-                                                             Dim placement = Tab(w, 1)
-                                                             Find(Of DevComponents.DotNetBar.Controls.CheckBoxX)(placement, "ringLimitCheckBox").Checked = True
-                                                             TypeInto(Find(Of Control)(placement, "ringLimitDoubleUnitInput"), "2")
-                                                             Find(Of Control)(w, "ringSetNameTextbox").Text = "Stope A"
-                                                         End Sub)
-            Find(Of Button)(window, "okButton").PerformClick()
+            LimitedRingSet("2")
             Item("DisplayRingSectionViewButton").RaiseClick()
             Dim view = RibbonWindow.Inner(Of Global.Aegis.HoleLayoutControl)(_main)
             Dim ring = _settings.ActiveProject.ActiveScenario.ActiveRingSet.SelectedRing
