@@ -16,6 +16,18 @@ Public Class ExplosiveReadonlyController
     Public Event PropertyChanged As ComponentModel.PropertyChangedEventHandler Implements ComponentModel.INotifyPropertyChanged.PropertyChanged
 
     ''' <summary>
+    ''' Raised with PropertyChanged: the unit charge calculator's boxes follow these (Mono's bindings follow a property's
+    ''' own Changed event, not PropertyChanged).
+    ''' </summary>
+    Public Event ChargeDiameterChanged As EventHandler
+    Public Event ChargeDensityChanged As EventHandler
+    Public Event IdealDetonationVelocityChanged As EventHandler
+    Public Event BulkInternalEnergyChanged As EventHandler
+    Public Event VODatChargeDiameterChanged As EventHandler
+    Public Event ThermochemicalPressureChanged As EventHandler
+    Public Event DetonationPressureChanged As EventHandler
+
+    ''' <summary>
     ''' Takes the property name as given, without checking it against the class.
     ''' </summary>
     Public Sub OnPropertyChanged(str As String)
@@ -56,6 +68,7 @@ Public Class ExplosiveReadonlyController
             If Not value.EffectivelyEquals(m_ChargeDiameter) Then
                 Me.m_ChargeDiameter = value
                 OnPropertyChanged("ChargeDiameter")
+                RaiseEvent ChargeDiameterChanged(Me, EventArgs.Empty)
             End If
         End Set
     End Property
@@ -71,6 +84,7 @@ Public Class ExplosiveReadonlyController
             If Not value.EffectivelyEquals(m_ChargeDensity) Then
                 Me.m_ChargeDensity = value
                 OnPropertyChanged("ChargeDensity")
+                RaiseEvent ChargeDensityChanged(Me, EventArgs.Empty)
             End If
         End Set
     End Property
@@ -99,6 +113,7 @@ Public Class ExplosiveReadonlyController
             If Not value.EffectivelyEquals(m_IdealDetonationVelocity) Then
                 Me.m_IdealDetonationVelocity = value
                 OnPropertyChanged("IdealDetonationVelocity")
+                RaiseEvent IdealDetonationVelocityChanged(Me, EventArgs.Empty)
             End If
         End Set
     End Property
@@ -113,6 +128,7 @@ Public Class ExplosiveReadonlyController
             If Not value.EffectivelyEquals(m_BulkInternalEnergy) Then
                 Me.m_BulkInternalEnergy = value
                 OnPropertyChanged("BulkInternalEnergy")
+                RaiseEvent BulkInternalEnergyChanged(Me, EventArgs.Empty)
             End If
         End Set
     End Property
@@ -128,6 +144,7 @@ Public Class ExplosiveReadonlyController
             If Not value.EffectivelyEquals(m_VODatChargeDiameter) Then
                 Me.m_VODatChargeDiameter = value
                 OnPropertyChanged("VODatChargeDiameter")
+                RaiseEvent VODatChargeDiameterChanged(Me, EventArgs.Empty)
             End If
         End Set
     End Property
@@ -142,6 +159,7 @@ Public Class ExplosiveReadonlyController
             If Not value.EffectivelyEquals(m_ThermochemicalPressure) Then
                 Me.m_ThermochemicalPressure = value
                 OnPropertyChanged("ThermochemicalPressure")
+                RaiseEvent ThermochemicalPressureChanged(Me, EventArgs.Empty)
             End If
         End Set
     End Property
@@ -156,6 +174,7 @@ Public Class ExplosiveReadonlyController
             If Not value.EffectivelyEquals(m_DetonationPressure) Then
                 Me.m_DetonationPressure = value
                 OnPropertyChanged("DetonationPressure")
+                RaiseEvent DetonationPressureChanged(Me, EventArgs.Empty)
             End If
         End Set
     End Property

@@ -11,6 +11,19 @@ Public Class RockReadonlyController
     Public Event PropertyChanged As ComponentModel.PropertyChangedEventHandler Implements ComponentModel.INotifyPropertyChanged.PropertyChanged
 
     ''' <summary>
+    ''' Raised with PropertyChanged: the unit charge calculator's boxes follow these (Mono's bindings follow a property's
+    ''' own Changed event, not PropertyChanged).
+    ''' </summary>
+    Public Event PWaveVelocityChanged As EventHandler
+    Public Event SWaveVelocityChanged As EventHandler
+    Public Event CrackVelocityChanged As EventHandler
+    Public Event DensityChanged As EventHandler
+    Public Event DynamicTensileStrengthChanged As EventHandler
+    Public Event DynamicCompressiveStrengthChanged As EventHandler
+    Public Event StaticTensileStrengthChanged As EventHandler
+    Public Event StaticCompressiveStrengthChanged As EventHandler
+
+    ''' <summary>
     ''' This is public, so outside code can raise a notification under any name, including names
     ''' that are not properties here.
     ''' </summary>
@@ -58,6 +71,7 @@ Public Class RockReadonlyController
             If Not value.EffectivelyEquals(_PWaveVelocity, 0.00001) Then
                 _PWaveVelocity = value
                 OnPropertyChanged(PI_PWAVE)
+                RaiseEvent PWaveVelocityChanged(Me, EventArgs.Empty)
             End If
         End Set
     End Property
@@ -76,6 +90,7 @@ Public Class RockReadonlyController
             If Not value.EffectivelyEquals(_SWaveVelocity, 0.00001) Then
                 _SWaveVelocity = value
                 OnPropertyChanged(PI_SWAVE)
+                RaiseEvent SWaveVelocityChanged(Me, EventArgs.Empty)
             End If
         End Set
     End Property
@@ -94,6 +109,7 @@ Public Class RockReadonlyController
             If Not value.EffectivelyEquals(_CrackVelocity, 0.00001) Then
                 _CrackVelocity = value
                 OnPropertyChanged(PI_CRACK_VELOCITY)
+                RaiseEvent CrackVelocityChanged(Me, EventArgs.Empty)
             End If
         End Set
     End Property
@@ -112,6 +128,7 @@ Public Class RockReadonlyController
             If Not value.EffectivelyEquals(_Density, 0.00001) Then
                 _Density = value
                 OnPropertyChanged(PI_DENSITY)
+                RaiseEvent DensityChanged(Me, EventArgs.Empty)
             End If
         End Set
     End Property
@@ -130,6 +147,7 @@ Public Class RockReadonlyController
             If Not value.EffectivelyEquals(_DynamicTensileStrength, 0.00001) Then
                 _DynamicTensileStrength = value
                 OnPropertyChanged(PI_DYNAMIC_TENSILE_STRENGTH)
+                RaiseEvent DynamicTensileStrengthChanged(Me, EventArgs.Empty)
             End If
         End Set
     End Property
@@ -148,6 +166,7 @@ Public Class RockReadonlyController
             If Not value.EffectivelyEquals(_DynamicCompressiveStrength, 0.00001) Then
                 _DynamicCompressiveStrength = value
                 OnPropertyChanged(PI_DYNAMIC_COMPRESSIVE_STRENGTH)
+                RaiseEvent DynamicCompressiveStrengthChanged(Me, EventArgs.Empty)
             End If
         End Set
     End Property
@@ -166,6 +185,7 @@ Public Class RockReadonlyController
             If Not value.EffectivelyEquals(_StaticCompressiveStrength, 0.00001) Then
                 _StaticCompressiveStrength = value
                 OnPropertyChanged(PI_STATIC_COMPRESSIVE_STRENGTH)
+                RaiseEvent StaticCompressiveStrengthChanged(Me, EventArgs.Empty)
             End If
         End Set
     End Property
@@ -184,6 +204,7 @@ Public Class RockReadonlyController
             If Not value.EffectivelyEquals(_StaticTensileStrength, 0.00001) Then
                 _StaticTensileStrength = value
                 OnPropertyChanged(PI_STATIC_TENSILE_STRENGTH)
+                RaiseEvent StaticTensileStrengthChanged(Me, EventArgs.Empty)
             End If
         End Set
     End Property

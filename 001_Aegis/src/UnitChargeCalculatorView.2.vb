@@ -32,7 +32,7 @@ Partial Public Class UnitChargeCalculatorView
         End With
 
         With dui_time_to_free_face2
-            ControlExtensions.Initialize(dui_time_to_free_face2, New TimeConverter(Time.Unit.milliseconds), Time.Unit.milliseconds, 2)
+            ControlExtensions.Initialize(dui_time_to_free_face2, New TimeConverter(Time.Unit.milliseconds, Time.Unit.milliseconds), Time.Unit.milliseconds, 2)
         End With
 
         With dui_unit_charge_volume2
@@ -47,7 +47,7 @@ Partial Public Class UnitChargeCalculatorView
             ControlExtensions.Initialize(dui_unit_charge_energy2, New EnergyConverter(Energy.Unit.inchPoundForces), Energy.Unit.inchPoundForces, Energy.Unit.footPoundForces, DisplayBaseUnits, 2)
         End With
 
-        ControlExtensions.Initialize({dui_internal_surface_area}, New AreaConverter(Area.Unit.squareInches, Area.Unit.squareFeet), Area.Unit.squareInches, Area.Unit.squareFeet, DisplayBaseUnits, 2)
+        ControlExtensions.Initialize({dui_internal_surface_area}, New AreaConverter(Area.Unit.squareFeet), Area.Unit.squareInches, Area.Unit.squareFeet, DisplayBaseUnits, 2)
 
         ControlExtensions.Initialize({dui_impulse_force}, New ForceSecondUnitConverter(ForceSecond.Unit.PoundPerMinuteTimesSquareInch), ForceSecond.Unit.PoundForceSecond, ForceSecond.Unit.NewtonSecond, DisplayBaseUnits, 2)
     End Sub

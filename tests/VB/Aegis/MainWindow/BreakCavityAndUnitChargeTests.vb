@@ -102,20 +102,7 @@ Namespace Aegis.MainWindow
         <Fact>
         Public Sub UnitChargeCalculatorShowsTheUnitChargeOfTheHoleTyped()
             Using window As New RibbonWindow()
-                Dim workbook = window.Click(Of Global.Aegis.DesignerBreakCalculatorDock)("btn_break_workbook")
-                DirectCast(workbook.StartScreen.Controls.Find("btn_unit_charge", True).Single(), Button).PerformClick()
-                Dim calculator = workbook.Pages(workbook.Pages.Count - 1).Controls.OfType(Of Global.Aegis.UnitChargeCalculatorView)().Single()
-                ' The database's gassed bulk emulsion (1.15 t/m3) and its first rock picked, an 8.9 cm hole and a 2.5 m burden typed
-                ' (each box clicked into first).
-                DirectCast(calculator.Controls.Find("cbo_explosive", True).Single(), ComboBox).SelectedIndex = 2
-                DirectCast(calculator.Controls.Find("cbo_rock", True).Single(), ComboBox).SelectedIndex = 1
-                For Each typed In {("dui_hole_diameter", "8.9"), ("dui_current_pattern_burden", "2.5")}
-                    Dim box = RibbonWindow.Inner(Of TextBox)(calculator.Controls.Find(typed.Item1, True).Single())
-                    box.Focus()
-                    Application.DoEvents()
-                    box.Text = typed.Item2
-                    workbook.ValidateChildren()
-                Next
+                Dim calculator = UnitChargeProductBoxesTests.Calculator(window)
                 ' The charge of a metre of hole, 7.15 kg.
                 Dim weight = DirectCast(calculator.Controls.Find("dui_unit_charge_weight2", True).Single(), Global.CalteNor.DoubleUnitInput3)
                 Assert.Equal(Math.PI / 4 * 0.089 ^ 2 * 1150, weight.Value, 6)
