@@ -96,7 +96,7 @@ Partial Public Class CostModelManager
         End If
     End Sub
 
-    Private Sub CostModelManager_StateChanged(sender As Object, e As EventArgs)
+    Private Sub CostModelManager_StateChanged(sender As Object, e As EventArgs) Handles SuperTabControl1.SelectedTabChanged
         Dim hasTabs As Boolean = SuperTabControl1.Tabs.Count > 0
         Me.btn_save.Enabled = hasTabs
         Me.btn_add_cost.Enabled = hasTabs

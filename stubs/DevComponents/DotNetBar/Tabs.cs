@@ -137,6 +137,7 @@ namespace DevComponents.DotNetBar
 
         void IItemOwner.ItemsChanged()
         {
+            var old = selected;
             if (pendingIndex >= 0 && pendingIndex < Tabs.Count) { selected = Tabs[pendingIndex]; pendingIndex = -1; }
             if (selected == null || !Tabs.Contains(selected))
             {
@@ -145,6 +146,8 @@ namespace DevComponents.DotNetBar
             }
             BaseItem.Fill(Strip.Items, Tabs, false);
             ShowSelected();
+            // a tab added to none, or the selected tab removed, changes the selection too
+            if (selected != old) OnSelectedTabChanged(new SelectedTabChangedEventArgs(old, selected));
         }
 
         /// <summary>Shows the selected tab's panel and hides the others.</summary>

@@ -62,7 +62,9 @@ namespace DevComponents.DotNetBar.SuperGrid
         public Bitmap EditorCellBitmap { get; set; }
         public EditorPanel EditorPanel { get; set; }
         public bool SuspendUpdate { get; set; }
-        public virtual bool EditorValueChanged { get; set; }
+        /// <summary>Typed text is taken first: Mono parses it only when the box loses focus, after the grid's commit.</summary>
+        public virtual bool EditorValueChanged { get { if (UserEdit) ValidateEditText(); return changed; } set => changed = value; }
+        private bool changed;
         public virtual CellEditMode CellEditMode => CellEditMode.InPlace;
         public virtual bool CanInterrupt => true;
         public virtual StretchBehavior StretchBehavior => StretchBehavior.Both;

@@ -13,7 +13,7 @@ Namespace Aegis.Costs
 
         Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
 
-        Private Shared Function Item(form As Form, name As String) As ButtonItem
+        Friend Shared Function Item(form As Form, name As String) As ButtonItem
             Return DirectCast(form.GetType().GetProperty(name, Flags).GetValue(form), ButtonItem)
         End Function
 
@@ -22,6 +22,26 @@ Namespace Aegis.Costs
             node.EnsureVisible()
             Return Enumerable.Range(0, tree.Height).First(Function(v) tree.GetNodeAt(30, v) Is node)
         End Function
+
+        ''' <summary>The cost cell of the open model's one rule.</summary>
+        Friend Shared Function CostCell(manager As Form) As GridCell
+            Dim grid = MainWindow.RibbonWindow.Inner(Of Global.Aegis.CostModelSupergrid)(manager).SuperGridControl1
+            Return grid.PrimaryGrid.Rows.OfType(Of GridRow)().Single().Cells.Cast(Of GridCell)().Single(Function(c) c.GridColumn.DataPropertyName = "CostDoubleValue")
+        End Function
+
+        ''' <summary>Applies the saved model to the scenario from the ribbon: picked in the cost model selector, OK.</summary>
+        Friend Shared Sub Apply(window As MainWindow.RibbonWindow, file As String)
+            ModalDialogs.Answer(Function(f) TypeOf f Is Global.Aegis.CostModelSelector,
+                                Sub(selector)
+                                    Dim tree = MainWindow.RibbonWindow.Inner(Of DevComponents.AdvTree.AdvTree)(selector)
+                                    Dim node = Project.ProjectFilesJobsTests.Rows(tree.Nodes).Single(Function(n) n.Text = IO.Path.GetFileName(file))
+                                    Dim click As New MouseEventArgs(MouseButtons.Left, 1, 30, RowY(tree, node), 0)
+                                    GetType(Control).GetMethod("OnMouseDown", Flags).Invoke(tree, {click})
+                                    GetType(Control).GetMethod("OnMouseUp", Flags).Invoke(tree, {click})
+                                    DirectCast(selector.Controls.Find("btn_ok", True).Single(), ButtonX).PerformClick()
+                                End Sub)
+            window.Item(Of ButtonItem)("btn_apply_cost_model").RaiseClick()
+        End Sub
 
         <Fact>
         Public Sub AModelMadeFromTheScenarioInTheManagerIsAppliedToIt()
@@ -34,10 +54,9 @@ Namespace Aegis.Costs
                     Item(manager, "btn_new_cost_model").RaiseClick()
                     Item(manager, "btn_scenario_costs").RaiseClick()
                     ' The scenario's one product (its ANFO, in its hole diameter) gets a cost typed in its row; the user leaves the cell.
-                    Dim grid = MainWindow.RibbonWindow.Inner(Of Global.Aegis.CostModelSupergrid)(manager).SuperGridControl1
-                    Dim cell = grid.PrimaryGrid.Rows.OfType(Of GridRow)().Single().Cells.Cast(Of GridCell)().Single(Function(c) c.GridColumn.DataPropertyName = "CostDoubleValue")
+                    Dim cell = CostCell(manager)
                     Assert.True(cell.BeginEdit(True))
-                    Dim editor = DirectCast(grid.ActiveEditor, Control)
+                    Dim editor = DirectCast(cell.SuperGrid.ActiveEditor, Control)
                     editor.Text = "1.2"
                     GetType(Control).GetMethod("OnLostFocus", Flags).Invoke(editor, {EventArgs.Empty})
                     cell.EndEdit()
@@ -46,16 +65,7 @@ Namespace Aegis.Costs
                     manager.Close()
                     Assert.True(manager.IsDisposed)
 
-                    ModalDialogs.Answer(Function(f) TypeOf f Is Global.Aegis.CostModelSelector,
-                                        Sub(selector)
-                                            Dim tree = MainWindow.RibbonWindow.Inner(Of DevComponents.AdvTree.AdvTree)(selector)
-                                            Dim node = Project.ProjectFilesJobsTests.Rows(tree.Nodes).Single(Function(n) n.Text = IO.Path.GetFileName(file))
-                                            Dim click As New MouseEventArgs(MouseButtons.Left, 1, 30, RowY(tree, node), 0)
-                                            GetType(Control).GetMethod("OnMouseDown", Flags).Invoke(tree, {click})
-                                            GetType(Control).GetMethod("OnMouseUp", Flags).Invoke(tree, {click})
-                                            DirectCast(selector.Controls.Find("btn_ok", True).Single(), ButtonX).PerformClick()
-                                        End Sub)
-                    window.Item(Of ButtonItem)("btn_apply_cost_model").RaiseClick()
+                    Apply(window, file)
                     Dim rule = scenario.CostsApplied.AppliedCostModel.CostRules.Single()
                     Assert.Equal((1.2, Global.UUBase.Common.Math.Units.Cost.unit.per_lb), (rule.CostDoubleValue, rule.CostUnit))
                     ' The scenario's costs open: the one rule prices its charges.
