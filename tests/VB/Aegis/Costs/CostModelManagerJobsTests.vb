@@ -6,7 +6,8 @@ Namespace Aegis.Costs
 
     ''' <summary>
     ''' A cost model made in the cost model manager (the analyzer ribbon's button): New with the file named in the save
-    ''' dialog, the rules the scenario needs added, their costs typed in the grid and the model saved; then applied to the
+    ''' dialog (its tab opens with the ribbon's rule and save buttons on), the rules the scenario needs added, their costs
+    ''' typed in the grid (Enter in the cell's editor) and the model saved; then applied to the
     ''' scenario from the ribbon (a pick in the cost model selector and its OK), which opens the scenario's costs.
     ''' </summary>
     Public Class CostModelManagerJobsTests
@@ -52,14 +53,17 @@ Namespace Aegis.Costs
                     Dim manager = window.Click(Of Global.Aegis.CostModelManager)("btn_cost_model_manager")
                     ModalDialogs.PickFile(file)
                     Item(manager, "btn_new_cost_model").RaiseClick()
+                    ' The new model's tab is open: the ribbon's rule and save buttons are on.
+                    Assert.All({"btn_scenario_costs", "btn_project_costs", "btn_add_cost", "btn_add_explosive", "btn_add_primer", "btn_add_detonators", "btn_remove_cost", "btn_save", "btn_save_as"},
+                               Sub(name) Assert.True(Item(manager, name).Enabled, name))
                     Item(manager, "btn_scenario_costs").RaiseClick()
-                    ' The scenario's one product (its ANFO, in its hole diameter) gets a cost typed in its row; the user leaves the cell.
+                    ' The scenario's one product (its ANFO, in its hole diameter) gets a cost typed in its row's editor; Enter is pressed there.
                     Dim cell = CostCell(manager)
                     Assert.True(cell.BeginEdit(True))
-                    Dim editor = DirectCast(cell.SuperGrid.ActiveEditor, Control)
-                    editor.Text = "1.2"
-                    GetType(Control).GetMethod("OnLostFocus", Flags).Invoke(editor, {EventArgs.Empty})
-                    cell.EndEdit()
+                    Dim box = DirectCast(cell.SuperGrid.ActiveEditor, Control).Controls.OfType(Of TextBox)().Single()
+                    box.Text = "1.2"
+                    Assert.True(box.PreProcessMessage(Message.Create(box.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero)))
+                    Assert.Equal(1.2, cell.Value)
                     Assert.IsType(Of Date)(cell.GridRow.Cells.Cast(Of GridCell)().Single(Function(c) c.GridColumn.DataPropertyName = "DateUpdated").Value)
                     Item(manager, "btn_save").RaiseClick()
                     manager.Close()
@@ -68,6 +72,7 @@ Namespace Aegis.Costs
                     Apply(window, file)
                     Dim rule = scenario.CostsApplied.AppliedCostModel.CostRules.Single()
                     Assert.Equal((1.2, Global.UUBase.Common.Math.Units.Cost.unit.per_lb), (rule.CostDoubleValue, rule.CostUnit))
+                    Assert.All(scenario.CostsApplied.AllCosts, Sub(c) Assert.Equal(1.2 * c.Quantity, c.TotalCostOfItem, 6))
                     ' The scenario's costs open: the one rule prices its charges.
                     Dim costs = Application.OpenForms.OfType(Of Global.Aegis.ScenarioCostsForm)().Single()
                     Assert.Equal({"1", "0"}, {"lbl_costs_used", "lbl_costs_unused"}.Select(Function(name) costs.Controls.Find(name, True).Single().Text))
