@@ -32,6 +32,7 @@ Namespace Aegis.Reports
 
         <Fact>
         Public Sub TheEditorsItemsAreReadBackFromTheirTemplateAndTheReportRecoversItOnce()
+            IO.Directory.CreateDirectory(Global.Aegis.ProjectConstants.ScenarioReportPath) ' the galleries make it once a main window is open
             Dim before = IO.Directory.GetFiles(Global.Aegis.ProjectConstants.ScenarioReportPath)
             Try
                 Using window As New MainWindow.RibbonWindow()

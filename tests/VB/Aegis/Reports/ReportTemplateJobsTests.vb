@@ -85,6 +85,7 @@ Namespace Aegis.Reports
 
         <Fact>
         Public Sub ATemplateMadeInTheGalleryAddsAReportThatIsEditedAndDeletedFromTheTree()
+            IO.Directory.CreateDirectory(Global.Aegis.ProjectConstants.ScenarioReportPath) ' the galleries make it once a main window is open
             Dim before = IO.Directory.GetFiles(Global.Aegis.ProjectConstants.ScenarioReportPath)
             Try
                 ' Deleting a report is refused in read-only mode, which a designer licence lifts (held in the test, not made by the start).
