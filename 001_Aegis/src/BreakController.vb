@@ -52,6 +52,14 @@ Public Class BreakController
     Private _breakRadius As Double
     ''' <summary>Raised with PropertyChanged: the break radius box follows it (Mono's bindings follow a property's own Changed event).</summary>
     Public Event BreakRadiusChanged As EventHandler
+    ''' <summary>Raised with PropertyChanged too: the pattern's boxes follow these, their values and whether they show.</summary>
+    Public Event CalculateSpacingOverlapChanged As EventHandler
+    Public Event CalculateBurdenOverlapChanged As EventHandler
+    Public Event SpacingChanged As EventHandler
+    Public Event BurdenChanged As EventHandler
+    Public Event SpacingOverlapChanged As EventHandler
+    Public Event BurdenOverlapChanged As EventHandler
+    Public Event SBRatioChanged As EventHandler
     Public ReadOnly Property BreakRadius As Double
         Get
             Return _breakRadius
@@ -85,10 +93,11 @@ Public Class BreakController
     Protected _useCustomStaticTensileStrength As Boolean
     Public Const PI_ROCK_USE_CUSTOM_STS As String = "UseCustomStaticTensileStrength"
 
-    Private _calculateSpacingOverlap As Boolean
+    ' Both start True: without a break radius spacing and burden are the inputs (see AllowOverlapEdits).
+    Private _calculateSpacingOverlap As Boolean = True
     Public Const PI_CALCULATE_SPACING_OVERLAP As String = "CalculateSpacingOverlap"
 
-    Private _calculateBurdenOverlap As Boolean
+    Private _calculateBurdenOverlap As Boolean = True
     Public Const PI_CALCULATE_BURDEN_OVERLAP As String = "CalculateBurdenOverlap"
 
     Private _allowOverlapEdits As Boolean
@@ -243,6 +252,7 @@ Public Class BreakController
             _calculateSpacingOverlap = value
 
             OnPropertyChanged(PI_CALCULATE_SPACING_OVERLAP)
+            RaiseEvent CalculateSpacingOverlapChanged(Me, EventArgs.Empty)
         End Set
     End Property
 
@@ -255,6 +265,7 @@ Public Class BreakController
             _calculateBurdenOverlap = value
 
             OnPropertyChanged(PI_CALCULATE_BURDEN_OVERLAP)
+            RaiseEvent CalculateBurdenOverlapChanged(Me, EventArgs.Empty)
         End Set
     End Property
 
@@ -341,6 +352,7 @@ Public Class BreakController
                 Spacing = overlapCalculatorModel.PatternSpacing
             End If
             OnPropertyChanged(PI_SPACING_OVERLAP)
+            RaiseEvent SpacingOverlapChanged(Me, EventArgs.Empty)
         End Set
     End Property
 
@@ -357,6 +369,7 @@ Public Class BreakController
                 Burden = overlapCalculatorModel.PatternBurden
             End If
             OnPropertyChanged(PI_BURDEN_OVERLAP)
+            RaiseEvent BurdenOverlapChanged(Me, EventArgs.Empty)
         End Set
     End Property
 
@@ -369,6 +382,7 @@ Public Class BreakController
             _spacing = value
             UpdateCalculations()
             OnPropertyChanged(PI_SPACING)
+            RaiseEvent SpacingChanged(Me, EventArgs.Empty)
         End Set
     End Property
 
@@ -381,6 +395,7 @@ Public Class BreakController
             _burden = value
             UpdateCalculations()
             OnPropertyChanged(PI_BURDEN)
+            RaiseEvent BurdenChanged(Me, EventArgs.Empty)
         End Set
     End Property
 
@@ -393,6 +408,7 @@ Public Class BreakController
             _sbRatio = value
             OverlapStaggered = Not _sbRatio.EffectivelyEquals(1, 0.00001)
             OnPropertyChanged(PI_SB_RATIO)
+            RaiseEvent SBRatioChanged(Me, EventArgs.Empty)
         End Set
     End Property
 
@@ -512,24 +528,28 @@ Public Class BreakController
         If value.EffectivelyEquals(_spacingOverlap, 0.00001) Then Return
         _spacingOverlap = value
         OnPropertyChanged(PI_SPACING_OVERLAP)
+        RaiseEvent SpacingOverlapChanged(Me, EventArgs.Empty)
     End Sub
 
     Private Sub SetBurdenOverlap(ByVal value As Double)
         If value.EffectivelyEquals(_burdenOverlap, 0.00001) Then Return
         _burdenOverlap = value
         OnPropertyChanged(PI_BURDEN_OVERLAP)
+        RaiseEvent BurdenOverlapChanged(Me, EventArgs.Empty)
     End Sub
 
     Private Sub SetSpacing(value As Double)
         If value.EffectivelyEquals(_spacing, 0.00001) Then Return
         _spacing = value
         OnPropertyChanged(PI_SPACING)
+        RaiseEvent SpacingChanged(Me, EventArgs.Empty)
     End Sub
 
     Private Sub SetBurden(ByVal value As Double)
         If value.EffectivelyEquals(_burden, 0.00001) Then Return
         _burden = value
         OnPropertyChanged(PI_BURDEN)
+        RaiseEvent BurdenChanged(Me, EventArgs.Empty)
     End Sub
 
     Private Sub SetChargeDiameter(value As Double)

@@ -65,13 +65,13 @@ Namespace UUBase.CoreEntities
         <Fact>
         Public Sub OverlapIsWorkedOutFromThePatternOrThePatternFromTheOverlap()
             Dim fromPattern As New OverlapCalculatorModel(2.0, 3.0, 2.4, 0, 0, True, True, True)
-            Assert.Equal(25.0, fromPattern.SpacingOverlap, 9)
-            Assert.Equal((1 - System.Math.Sqrt(2.4 * 2.4 + 1.5 * 1.5) / 4) * 100, fromPattern.BurdenOverlap, 9)
+            Assert.Equal(0.25, fromPattern.SpacingOverlap, 9)
+            Assert.Equal(1 - System.Math.Sqrt(2.4 * 2.4 + 1.5 * 1.5) / 4, fromPattern.BurdenOverlap, 9)
 
             Dim fromOverlap As New OverlapCalculatorModel(2.0, 0, 0, fromPattern.SpacingOverlap, fromPattern.BurdenOverlap, False, False, True)
             Assert.Equal(3.0, fromOverlap.PatternSpacing, 9)
             Assert.Equal(2.4, fromOverlap.PatternBurden, 9)
-            Assert.True(Double.IsNaN(New OverlapCalculatorModel(2.0, 3.0, 0, 0, 90, True, False, True).PatternBurden))
+            Assert.True(Double.IsNaN(New OverlapCalculatorModel(2.0, 3.0, 0, 0, 0.9, True, False, True).PatternBurden))
         End Sub
 
     End Class

@@ -175,7 +175,7 @@ Namespace Common.Core.Break
     End Class
 
     ''' <summary>
-    ''' The overlap of the break circles of neighbouring holes (percent of the circle's diameter):
+    ''' The overlap of the break circles of neighbouring holes (a fraction of the circle's diameter):
     ''' along the row, 1 − spacing / 2R; across the rows, 1 − d / 2R, d the burden, or the distance to
     ''' the nearest hole of the next row (√(burden² + (spacing/2)²)) when the rows are staggered. Each
     ''' overlap is worked out from the pattern when asked, else the spacing or burden from the overlap.
@@ -189,18 +189,18 @@ Namespace Common.Core.Break
             Dim diameter = 2 * breakRadius
             If calculateSpacingOverlap Then
                 PatternSpacing = spacing
-                Me.SpacingOverlap = (1 - spacing / diameter) * 100
+                Me.SpacingOverlap = 1 - spacing / diameter
             Else
                 Me.SpacingOverlap = spacingOverlap
-                PatternSpacing = diameter * (1 - spacingOverlap / 100)
+                PatternSpacing = diameter * (1 - spacingOverlap)
             End If
             If calculateBurdenOverlap Then
                 PatternBurden = burden
                 Dim d = If(staggered, System.Math.Sqrt(burden * burden + PatternSpacing * PatternSpacing / 4), burden)
-                Me.BurdenOverlap = (1 - d / diameter) * 100
+                Me.BurdenOverlap = 1 - d / diameter
             Else
                 Me.BurdenOverlap = burdenOverlap
-                Dim d = diameter * (1 - burdenOverlap / 100)
+                Dim d = diameter * (1 - burdenOverlap)
                 PatternBurden = If(staggered, If(d * d >= PatternSpacing * PatternSpacing / 4, System.Math.Sqrt(d * d - PatternSpacing * PatternSpacing / 4), Double.NaN), d)
             End If
         End Sub

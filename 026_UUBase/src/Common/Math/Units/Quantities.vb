@@ -831,7 +831,7 @@ Namespace Common.Math.Units
 
     End Class
 
-    ''' <summary>Converts proportions; indices as Percent.Unit. By default the base is Percent and the target Fraction.</summary>
+    ''' <summary>Converts proportions; indices as Percent.Unit. By default the base is Percent and the target Fraction; given a target alone, the base is the fraction.</summary>
     <Serializable>
     Public Class PercentConverter
         Inherits UnitConverter
@@ -841,7 +841,7 @@ Namespace Common.Math.Units
         End Sub
 
         Public Sub New(targetIndex As Integer)
-            Me.New(0, targetIndex)
+            Me.New(Percent.Unit.Fraction, targetIndex)
         End Sub
 
         Public Sub New(baseIndex As Integer, targetIndex As Integer)
