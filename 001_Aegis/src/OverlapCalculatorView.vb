@@ -36,8 +36,8 @@ Public Class OverlapCalculatorView
         Bind(_radius, NameOf(OverlapCalculatorController.BreakRadius))
         Bind(_spacing, NameOf(OverlapCalculatorController.Spacing))
         Bind(_burden, NameOf(OverlapCalculatorController.Burden))
-        Bind(_spacingOverlap, NameOf(OverlapCalculatorController.SpacingOverlap))
-        Bind(_burdenOverlap, NameOf(OverlapCalculatorController.BurdenOverlap))
+        Bind(_spacingOverlap, NameOf(OverlapCalculatorController.SpacingOverlap), 100)
+        Bind(_burdenOverlap, NameOf(OverlapCalculatorController.BurdenOverlap), 100)
         _calculateSpacingOverlap.DataBindings.Add("Checked", _controller, NameOf(OverlapCalculatorController.CalculateSpacingOverlap), False, DataSourceUpdateMode.OnPropertyChanged)
         _calculateBurdenOverlap.DataBindings.Add("Checked", _controller, NameOf(OverlapCalculatorController.CalculateBurdenOverlap), False, DataSourceUpdateMode.OnPropertyChanged)
         _staggered.DataBindings.Add("Checked", _controller, NameOf(OverlapCalculatorController.Staggered), False, DataSourceUpdateMode.Never)
@@ -57,12 +57,16 @@ Public Class OverlapCalculatorView
         If calculate IsNot Nothing Then table.Controls.Add(calculate) Else table.Controls.Add(New Label With {.AutoSize = True})
     End Sub
 
-    ''' <summary>A value typed is taken when the box is left; what cannot be read as a number is not.</summary>
-    Private Sub Bind(box As TextBox, propertyName As String)
+    ''' <summary>
+    ''' A value typed is taken when the box is left; what cannot be read as a number is not. A box with a scale shows
+    ''' the controller's value times it (the overlaps, kept as fractions, in percent) and takes what is typed back.
+    ''' </summary>
+    Private Sub Bind(box As TextBox, propertyName As String, Optional scale As Double = 1)
         Dim binding = box.DataBindings.Add("Text", _controller, propertyName, True, DataSourceUpdateMode.OnValidation, String.Empty, "0.###")
+        If scale <> 1 Then AddHandler binding.Format, Sub(s, e) e.Value = (CDbl(e.Value) * scale).ToString("0.###")
         AddHandler binding.Parse, Sub(s, e)
                                       Dim value As Double
-                                      e.Value = If(Double.TryParse(CStr(e.Value), value), value, Double.NaN)
+                                      e.Value = If(Double.TryParse(CStr(e.Value), value), value / scale, Double.NaN)
                                   End Sub
     End Sub
 

@@ -57,7 +57,7 @@ Namespace Aegis.Forms
         Public Sub RecentWorkbookOpensItsCalculatorsOnTheirSavedValues()
             Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
             Dim saved As New Global.Aegis.BreakWorkbook() With {.CurrentWorkbookFileHeader = New Global.Aegis.BreakFileHeader()}
-            saved.AddController(New Global.Aegis.OverlapCalculatorController(1.2, 2.0, 0, False, 1.5, 0, False, "", "Overlap"))
+            saved.AddController(New Global.Aegis.OverlapCalculatorController(1.2, 1.92, 0.2, False, 1.5, 0, False, "", "Overlap"))
             saved.AddController(New Global.Aegis.UnitChargeLengthController() With {.HoleDiameter = 0.102})
             Global.UUBase.Common.Serialization.JSONHelper.SerializeToFile(Global.Aegis.Serialization.BreakWorkbookDP.GetDataPackage(saved), file, Global.Aegis.Serialization.SerializationBinder.SerializationSettings())
             Using window As New MainWindow.RibbonWindow()
@@ -76,6 +76,8 @@ Namespace Aegis.Forms
 
                 Dim overlap = workbook.Pages(1).Controls.OfType(Of Global.Aegis.OverlapCalculatorView)().Single()
                 Assert.Equal(1.5, overlap.Controller.Burden)
+                ' The spacing overlap, kept as a fraction, shows in percent.
+                Assert.Equal("20", overlap.Controls.OfType(Of TableLayoutPanel)().Single().Controls.OfType(Of TextBox)().ElementAt(3).Text)
                 Dim unitCharge = workbook.Pages(2).Controls.OfType(Of Global.Aegis.UnitChargeCalculatorView)().Single()
                 Assert.Equal(0.102, unitCharge.Controller.HoleDiameter)
             End Using

@@ -6,8 +6,8 @@ Namespace Aegis.Forms
     Public Class OverlapWorkbookTests
 
         ''' <summary>
-        ''' A 1.5 m break radius typed gives a 3 m spacing, a 0.2 (20 %) spacing overlap then 2.4 m; with the burden overlap worked
-        ''' out (its Calculate ticked), a 2 m burden gives 0.333.
+        ''' A 1.5 m break radius typed gives a 3 m spacing, a 20 % spacing overlap then 2.4 m; with the burden overlap worked
+        ''' out (its Calculate ticked), a 2 m burden gives 33.333 %. The controller keeps the overlaps as fractions.
         ''' </summary>
         <Fact>
         Public Sub OverlapBoxesShowTheValuesWorkedOut()
@@ -17,11 +17,11 @@ Namespace Aegis.Forms
                 Dim boxes = table.Controls.OfType(Of TextBox)().ToArray()
                 TypeInto.TypeInto(boxes(0), "1.5")
                 Assert.Equal("3", boxes(1).Text)
-                TypeInto.TypeInto(boxes(3), "0.2")
+                TypeInto.TypeInto(boxes(3), "20")
                 Assert.Equal("2.4", boxes(1).Text)
                 table.Controls.OfType(Of CheckBox)().ElementAt(1).Checked = True
                 TypeInto.TypeInto(boxes(2), "2")
-                Assert.Equal("0.333", boxes(4).Text)
+                Assert.Equal("33.333", boxes(4).Text)
             End Using
         End Sub
 
