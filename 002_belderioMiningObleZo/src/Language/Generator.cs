@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Globalization;
 using System.Linq;
 using System.Text;
 
@@ -187,9 +188,9 @@ namespace belderio.Mining.ObleZo.Language
 
     private void GenerateCode(NumericExpression iNumericExpression)
     {
-      // Uses the current culture's number format, so the decimal separator can differ between
+      // Uses the invariant culture's number format, so the decimal separator is the same on all
       // machines.
-      Append(iNumericExpression.Value.ToString());
+      Append(Convert.ToString(iNumericExpression.Value, CultureInfo.InvariantCulture));
     }
 
     private void GenerateCode(AlphaExpression iAlphaExpression)
