@@ -49,7 +49,7 @@ sealed class BucketQueue {
         }
         // A sqrt(2) split doubles the resolution; for example priority 3 gives exponent 1, ratio
         // 1.5 and a result of 3, so bucket 2044.
-        exponent = 2 * exponent + (ratio > 1.4142135623730951 ? 1 : 0);
+        exponent = System.Math.Min(2 * exponent + (ratio > 1.4142135623730951 ? 1 : 0), 2047);
         int bucket = atLeastOne ? 2047 - exponent : 2048 + exponent;
         if (heads[bucket] == null) {
             // Non-empty buckets form a linked list from topBucket downward; a new bucket is
