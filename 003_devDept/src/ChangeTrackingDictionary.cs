@@ -239,9 +239,8 @@ sealed class ChangeTrackingDictionary : StringDictionary, ISerializable, IDictio
     {
         EnsureWritable();
         base.Add(key, value);
-        // Without item-added subscribers no event is raised, so item-changed and list-changed
-        // listeners miss additions made through Add.
-        if (itemAdded != null)
+        // The event is raised only when at least one listener is subscribed.
+        if ((itemAdded != null) || (itemChanged != null) || (listChanged != null))
         {
             OnItemAdded(new ChangeEventArgs(CollectionChangeAction.Add, new DictionaryEntry(key, value)));
         }
@@ -264,7 +263,7 @@ sealed class ChangeTrackingDictionary : StringDictionary, ISerializable, IDictio
             arrayList.Add(item);
         }
         base.Clear();
-        if ((itemRemoved == null) && (itemChanged == null))
+        if ((itemRemoved == null) && (itemChanged == null) && (listChanged == null))
         {
             return;
         }
@@ -292,7 +291,7 @@ sealed class ChangeTrackingDictionary : StringDictionary, ISerializable, IDictio
         // gives a null value.
         var left = this[key];
         base.Remove(key);
-        if ((itemRemoved != null) || (itemChanged != null))
+        if ((itemRemoved != null) || (itemChanged != null) || (listChanged != null))
         {
             OnItemRemoved(new ChangeEventArgs(CollectionChangeAction.Remove, new DictionaryEntry(key, left)));
         }
@@ -420,6 +419,11 @@ sealed class ChangeTrackingDictionary : StringDictionary, ISerializable, IDictio
             xmlTextWriter.Indentation = 1;
             xmlTextWriter.IndentChar = '\t';
             xmlTextWriter.Formatting = Formatting.Indented;
+            if (Count == 0)
+            {
+                xmlTextWriter.WriteStartElement(StringLookup.Get(894818448));
+                xmlTextWriter.WriteEndElement();
+            }
             WriteXml(xmlTextWriter, StringLookup.Get(894818448));
             xmlTextWriter.Close();
             output.Flush();
