@@ -827,8 +827,7 @@ internal sealed class CurveChain
     {
         bool ccw = v0.IsWeightPositive();
 
-        bool greater = ccw ? GeometryTests.IsLeft(v0.GetPoint(), v1.GetPoint(), p)
-          : GeometryTests.IsRight(v0.GetPoint(), v1.GetPoint(), p);
+        bool greater = GeometryTests.IsLeft(v0.GetPoint(), v1.GetPoint(), p);
 
         if (v0.GetY() <= p.GetY())
         {
