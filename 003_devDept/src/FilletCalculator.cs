@@ -616,7 +616,7 @@ internal sealed class FilletCalculator
         {
             if (curveB.StartPoint.DistanceTo(curveA.StartPoint) < 0.0001 && curveB.EndPoint.DistanceTo(curveA.EndPoint) < 0.0001
                                                                          && Vector3D.AreCoincident(curveB.StartTangent, curveA.StartTangent, 0.001)
-                                                                         && Vector3D.AreCoincident(curveB.StartTangent, curveA.StartTangent, 0.001))
+                                                                         && Vector3D.AreCoincident(curveB.EndTangent, curveA.EndTangent, 0.001))
             {
                 startPointProximity = curveA.StartPoint;
                 endPointProximity = curveA.EndPoint;
@@ -877,7 +877,7 @@ internal sealed class FilletCalculator
         if (proxiList.Count > 1)
         {
             List<Point3D> resultPointList = new List<Point3D>();
-            // Points closer than the shorter curve's length merge into one.
+            // Points closer than a relative tolerance of the shorter curve's length merge into one.
             double step = Math.Min(curveA.Length(), curveB.Length());
             foreach (IntersectionResult t in proxiList)
             {
@@ -957,7 +957,7 @@ internal sealed class FilletCalculator
         List<Point3D> resultPointList = new List<Point3D>();
         foreach (var c in intersections)
         {
-            // Points closer than the larger curve's size merge into one.
+            // Points closer than a relative tolerance of the larger curve's size merge into one.
             var size = Math.Max(aNurbs.ControlBoundingBox().Diagonal, bNurbs.ControlBoundingBox().Diagonal);
             Utility.AddDistinctPoint(c, resultPointList, size, false);
         }
