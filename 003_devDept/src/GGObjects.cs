@@ -724,7 +724,7 @@ internal sealed class GridPortionBuilder
 		second = this.nodes[columns * (rows - 1) - 1];
 		if (first == second)
 		{
-			this.poles.Flags = 8;
+			this.poles.Flags |= 8;
 			this.poles.Points[1].X = first.X;
 			this.poles.Points[1].Y = first.Y;
 			this.poles.Points[1].Z = first.Z;
@@ -733,11 +733,11 @@ internal sealed class GridPortionBuilder
 	private bool Transpose(ref int rows, ref int columns)
 	{
 		System.Collections.Generic.List<devDept.Geometry.MNODE> transposed = new System.Collections.Generic.List<devDept.Geometry.MNODE>();
-		for (int i = 0; i < rows; i++)
+		for (int i = 0; i < columns; i++)
 		{
-			for (int j = 0; j < columns; j++)
+			for (int j = 0; j < rows; j++)
 			{
-				int index = j * rows + i;
+				int index = j * columns + i;
 				devDept.Geometry.MNODE item = this.nodes[index];
 				transposed.Add(item);
 			}
