@@ -14,6 +14,7 @@ internal sealed class HyperplaneSolver
     private readonly double[] edgeB;
     private readonly double[] edgeC;
     private readonly double[] coordinates;
+    private readonly Random random = new Random();
 
     internal HyperplaneSolver(int dimension, double[] coordinates)
     {
@@ -109,12 +110,11 @@ internal sealed class HyperplaneSolver
     }
 
     /// <summary>
-    /// Moves only the last coordinate, by at most ±0.00005 * magnitude. On .NET Framework, a Random
-    /// created on every call is seeded from the clock.
+    /// Moves only the last coordinate, by at most ±0.00005 * magnitude. One Random per instance is
+    /// reused across calls, because on .NET Framework a new Random is seeded from the clock.
     /// </summary>
     internal void Perturb(int pointIndex, double magnitude)
     {
-        var random = new Random();
         var index = pointIndex * dimension + dimension - 1;
         coordinates[index] += 0.0001 * magnitude * (random.NextDouble() - 0.5);
     }
