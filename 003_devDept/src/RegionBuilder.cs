@@ -1050,7 +1050,7 @@ internal static class RegionBuilder
             // through its start point with the direction as normal, and it falls back to its own
             // planarity when it does not lie in that plane.
             if (contours != null && contours.Count == 1 && (holes == null ||
-                holes.Count == 0) && reference.IsLinear(filter.Epsilon, out devDept.Geometry.Segment3D _))
+                holes.Count == 0) && direction != null && reference.IsLinear(filter.Epsilon, out devDept.Geometry.Segment3D _))
             {
                 linePlane = new devDept.Geometry.Plane(reference.StartPoint, direction);
                 if (reference.IsInPlane(linePlane, filter.Epsilon))
@@ -1809,11 +1809,11 @@ internal static class RegionBuilder
             else if ((object)pendingSource == (object)source)
             {
                 ends[1] = curve.EndPoint;
-                // On the last piece the run ends at the ring's start point, so the merged curve
-                // closes the loop.
+                // On the last piece of a closed ring the run ends at the ring's start point, so the
+                // merged curve closes the loop.
                 if (index == curves.Count - 1)
                 {
-                    ends[1] = startPoint;
+                    ends[1] = closed ? startPoint : curve.EndPoint;
                     RegionBuilder.TrimSource(result, ends, ref pendingSource, null, null, index, reversed, trimCache,
                         out devDept.Geometry.Point3D _, out devDept.Geometry.Point3D _);
                 }
@@ -1958,7 +1958,7 @@ internal static class RegionBuilder
                 {
                     result.Add(pieces[secondIndex]);
                 }
-                added = 2;
+                added = (pieces[0] != null ? 1 : 0) + (pieces[1] != null ? 1 : 0);
             }
             else
             {
@@ -2022,7 +2022,7 @@ internal static class RegionBuilder
             return intersection;
         }
         source.Project(point, out parameter);
-        if (neighbor != null && trimCache != null)
+        if (neighbor is devDept.Geometry.Entities.GCurve && source is devDept.Geometry.Entities.GCurve && trimCache != null)
         {
             sourceCurve = (devDept.Geometry.Entities.GCurve)source;
             devDept.Geometry.Entities.GCurve neighborCurve = (devDept.Geometry.Entities.GCurve)neighbor;
