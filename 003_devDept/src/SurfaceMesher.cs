@@ -115,13 +115,13 @@ internal sealed class SurfaceMesher
 
         if (splitInU)
         {
-            leftNode.ltt = false;
-            leftNode.ltu = rootNode.ltu;
+            rightNode.ltt = false;
+            rightNode.ltu = rootNode.ltu;
         }
         else
         {
-            leftNode.ltt = rootNode.ltt;
-            leftNode.ltu = false;
+            rightNode.ltt = rootNode.ltt;
+            rightNode.ltu = false;
         }
 
         rebuildSurfaceNetFromParent(rootNode, midParameter, leftNode, rightNode, splitInU, multiplicity, index);
@@ -219,13 +219,13 @@ internal sealed class SurfaceMesher
 
         if (splitInU)
         {
-            leftNode.ltt = false;
-            leftNode.ltu = rootNode.ltu;
+            rightNode.ltt = false;
+            rightNode.ltu = rootNode.ltu;
         }
         else
         {
-            leftNode.ltt = rootNode.ltt;
-            leftNode.ltu = false;
+            rightNode.ltt = rootNode.ltt;
+            rightNode.ltu = false;
         }
 
         rebuildSurfaceNetFromParent(rootNode, parameter, leftNode, rightNode, splitInU, multiplicity, index);
@@ -267,13 +267,13 @@ internal sealed class SurfaceMesher
 
         if (splitInU)
         {
-            leftNode.ltt = false;
-            leftNode.ltu = rootNode.ltu;
+            rightNode.ltt = false;
+            rightNode.ltu = rootNode.ltu;
         }
         else
         {
-            leftNode.ltt = rootNode.ltt;
-            leftNode.ltu = false;
+            rightNode.ltt = rootNode.ltt;
+            rightNode.ltu = false;
         }
 
         rebuildSurfaceNetFromParent(rootNode, parameter, leftNode, rightNode, splitInU, multiplicity, reducedIndex);
@@ -528,7 +528,7 @@ internal sealed class SurfaceMesher
 
         double angleTol = Utility.RelativeTolerance;
 
-        for (i = 1; i <= (isMarginNode ? rootNode.mep() : rootNode.meo()); i++)
+        for (i = 0; i <= (isMarginNode ? rootNode.mep() : rootNode.meo()); i++)
         {
             refDir_2 = null;
 
