@@ -1074,8 +1074,15 @@ internal sealed class SurfaceTrimmer
                 // four points.
                 var quarter = curve.PointAt(curve.Domain.ParameterAt(0.333));
                 var half = curve.PointAt(curve.Domain.ParameterAt(0.666));
-                this.InvertPoint(quarter, absTol, out var pt1);
-                this.InvertPoint(half, absTol, out var pt2);
+                if (!this.InvertPoint(quarter, absTol, out var pt1))
+                {
+                    return false;
+                }
+
+                if (!this.InvertPoint(half, absTol, out var pt2))
+                {
+                    return false;
+                }
                 Array.Resize(ref uvPts, 4);
                 uvPts[3] = uvPts[1];
                 uvPts[1] = pt1;
@@ -1988,7 +1995,7 @@ internal sealed class SurfaceTrimmer
             south.Add(new BoundaryPoint(this.surface.DomainU.High, this.surface.DomainV.High));
             south.Add(new BoundaryPoint(this.surface.DomainU.Low, this.surface.DomainV.High));
             this.AddScanLines(trimCrvsGrps, minCloseDist, maxCloseDist, north, south, true, cvs, unusedNew, this.maxSize, ref index, out _);
-            this.TryCloseAndUpdate(trimCrvsGrps, gapTol, unusedNew, unusedCopy, north, east, south, west, table, out ccs, out unused);
+            if (this.TryCloseAndUpdate(trimCrvsGrps, gapTol, unusedNew, unusedCopy, north, east, south, west, table, out ccs, out unused)) return ccs;
         }
         else if (changedSplitDir1)
         {
@@ -1997,7 +2004,7 @@ internal sealed class SurfaceTrimmer
             east.Add(new BoundaryPoint(this.surface.DomainU.High, this.surface.DomainV.Low));
             east.Add(new BoundaryPoint(this.surface.DomainU.High, this.surface.DomainV.High));
             this.AddScanLines(trimCrvsGrps, minCloseDist, maxCloseDist, west, east, false, cvs, unusedNew, this.maxSize, ref index, out _);
-            this.TryCloseAndUpdate(trimCrvsGrps, gapTol, unusedNew, unusedCopy, north, east, south, west, table, out ccs, out unused);
+            if (this.TryCloseAndUpdate(trimCrvsGrps, gapTol, unusedNew, unusedCopy, north, east, south, west, table, out ccs, out unused)) return ccs;
         }
 
         var state = 0;
@@ -2556,13 +2563,13 @@ internal sealed class SurfaceTrimmer
                     continue;
                 }
 
-                curve2.IsPlanar(Utility.TOL3, out var plane);
+                var isPlanar = curve2.IsPlanar(Utility.TOL3, out var plane);
 
                 // On a revolved surface, a scan line at constant V may only reuse planar 3D edges
                 // whose plane is parallel to the surface plane.
                 if (this.surface is GRevolvedSurface && start.Y == end.Y)
                 {
-                    if (!Vector3D.AreParallel(((GRevolvedSurface)this.surface).Plane.AxisZ, plane.AxisZ))
+                    if (!isPlanar || plane == null || !Vector3D.AreParallel(((GRevolvedSurface)this.surface).Plane.AxisZ, plane.AxisZ))
                     {
                         continue;
                     }
