@@ -134,11 +134,12 @@ internal sealed class CurveSegment {
 
     public void SetCurve(GCurve value) {
         m_curve = value;
+        m_curveParts = null;
     }
 
     /// <summary>
-    /// Parts are computed once and cached; a later SetCurve does not clear the cache, so stale
-    /// parts can be returned.
+    /// Parts are computed once and cached; a later SetCurve clears the cache, so the parts are
+    /// recomputed for the new curve.
     /// </summary>
     public GCurve[] GetCurveParts() {
         if (m_curveParts == null && GetCurve() != null) {
