@@ -48,8 +48,7 @@ namespace devDept.Geometry
 
 
         /// <summary>
-        /// The rotated clone is thrown away, so this always returns null, both for circles and for
-        /// open arcs.
+        /// Returns the rotated clone for open arcs, and null for circles.
         /// </summary>
         internal static GArc RotateNonCircularArc(GArc arc)
         {
@@ -57,6 +56,7 @@ namespace devDept.Geometry
             {
                 var revertedArc = (GArc)arc.Clone();
                 revertedArc.Rotate(Math.PI - revertedArc.Domain.Mid, revertedArc.Plane.AxisZ, revertedArc.Plane.Origin);
+                return revertedArc;
             }
             return null;
         }
