@@ -109,7 +109,7 @@ namespace devDept.Geometry.Entities
                 // lkw - mult + 1. They are clamped to the interior and then turned into a range of
                 // sample indices.
                 first = Math.Max(k - this.lkw, this.lkw + 1);
-                last = Math.Min(k + this.lkw - mr[k + this.lkw] + 1, this.ldl());
+                last = Math.Min(k + this.lkw - mr[k] + 1, this.ldl());
 
                 first = pm[first];
                 last = ps[last];
