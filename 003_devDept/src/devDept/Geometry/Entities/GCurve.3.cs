@@ -70,6 +70,8 @@ namespace devDept.Geometry.Entities
             if (IsPlanar(Utility.AngularTolerance, out Plane plane))
             {
                 IGCurve c1 = Offset(amount, plane.AxisZ, tolerance, sharp);
+                if (c1 == null)
+                    return null;
                 IGCurve c2 = (IGCurve)Clone();
 
                 // The side to reverse depends on the sign of amount, so the two curves always run
