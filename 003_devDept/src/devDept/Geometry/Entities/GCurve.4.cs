@@ -499,7 +499,7 @@ namespace devDept.Geometry.Entities
 
             for (int i = 1; i < ControlPoints2.Length; i++)
             {
-                if (Point3D.DistanceSquared(ControlPoints2[i].Euclid, b.Position) < sq)
+                if (Point3D.DistanceSquared(ControlPoints2[i].Euclid, b.Position) > sq)
                 {
                     return false;
                 }
