@@ -859,7 +859,9 @@ namespace devDept.Geometry.Entities
                 GCurve ni = (GCurve)i;
                 try
                 {
-                    surfs.Add(ni.CreateRevolvedSurface(revolutionAngle, axis, pnt, ni));
+                    GSurface surf = ni.CreateRevolvedSurface(revolutionAngle, axis, pnt, ni);
+                    if (surf != null)
+                        surfs.Add(surf);
                 }catch(Exception)
                 { }
             }
