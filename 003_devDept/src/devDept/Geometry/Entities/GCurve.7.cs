@@ -88,8 +88,11 @@ namespace devDept.Geometry.Entities
                         }
                         // Sets the interior knots nearest each end to midpoints. This must run
                         // after the loop above so the loop cannot overwrite them.
-                        lkx[4] = ijk[1] / 2.0;
-                        lkx[(lkx.Length - degree) - 2] = (ijk[ijk.Length - 2] + 1.0) / 2.0;
+                        if (ijk.Length > 2)
+                        {
+                            lkx[4] = ijk[1] / 2.0;
+                            lkx[(lkx.Length - degree) - 2] = (ijk[ijk.Length - 2] + 1.0) / 2.0;
+                        }
                         break;
                     }
 
@@ -107,6 +110,7 @@ namespace devDept.Geometry.Entities
                         }
                         // Replaces the second-to-last entry with the mean of its neighbours,
                         // because the loop leaves the last pair unset.
+                        uk[uk.Length - 1] = ijk[ijk.Length - 1];
                         uk[uk.Length - 2] =
                             (uk[uk.Length - 1] + uk[uk.Length - 3]) / 2.0;
                         GNurbsBase.lli(uk, degree, ref lkx);
@@ -763,7 +767,7 @@ namespace devDept.Geometry.Entities
                 {
                     Q = new InterPoint(d2f.X, d2f.Y, d2f.Z, du, 0, dv, 0);
                     // The pair is flagged as tangent when the unit tangents are almost parallel.
-                    if (Utility.AreEqual(Math.Abs(Tangent * v2), 1.0, 1e+06))
+                    if (Utility.AreEqual(Math.Abs(Tangent * v2), 1.0, 1.0))
                         Q.IsTangent = true;
                     return true;
                 }
