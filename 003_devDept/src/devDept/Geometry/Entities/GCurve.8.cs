@@ -502,7 +502,7 @@ namespace devDept.Geometry.Entities
 			switch (lld)
 			{
 				case CurveKind.Line:
-					Project(P, coincidenceTol, allowOutside, out u);
+					coincTest = Project(P, coincidenceTol, allowOutside, out u);
 					break;
 				case CurveKind.Regular:
 				case CurveKind.Irregular:
