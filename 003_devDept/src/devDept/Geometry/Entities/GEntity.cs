@@ -848,9 +848,8 @@ namespace devDept.Geometry.Entities
 		/// <returns>The new <see cref="GSolid" /> array.</returns>
 		internal GSolid[] SweepToSolids(IGCurve curve, double draftAngleInRadians, bool morphing, sweepMethodType sweepMethod)
 		{
-			// The morphing argument is not passed on, and the sweep always uses true for the last
-			// argument.
-			return GSolid.CreateSweeps(curve, (IGCurve)this, draftAngleInRadians, sweepMethod, true);
+			// The morphing argument is passed on as the last argument.
+			return GSolid.CreateSweeps(curve, (IGCurve)this, draftAngleInRadians, sweepMethod, morphing);
 		}
 
 		#endregion
