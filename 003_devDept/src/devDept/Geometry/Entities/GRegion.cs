@@ -991,7 +991,7 @@ namespace devDept.Geometry.Entities
 						}
 						else if (param1 < param2 && !lastNode.Value.IsForward)
 						{
-							if (!Utility.AreEqual(param1, current.Domain.Max, current.Domain.Length))
+							if (!Utility.AreEqual(param1, current.Domain.Min, current.Domain.Length))
 							{
 								current.SubCurve(current.StartPoint, interPt1, out piece);
 								piece.Reverse();
@@ -999,7 +999,7 @@ namespace devDept.Geometry.Entities
 								piece.FromBooleanIntersection = current.FromBooleanIntersection;
 								pieces.Add(piece);
 							}
-							if (!Utility.AreEqual(current.Domain.Min, param2, current.Domain.Length))
+							if (!Utility.AreEqual(current.Domain.Max, param2, current.Domain.Length))
 							{
 								current.SubCurve(interPt2, current.EndPoint, out piece);
 								piece.Reverse();
