@@ -481,7 +481,7 @@ namespace devDept.Geometry
                 Vector3D axisY = Vector3D.Cross(tangents[i], Vector3D.Cross(accelerations[i], tangents[i]));
                 axisY.Normalize();
 
-                stack[i] = new Plane(positions[i], tangents[i], axisY);
+                stack[i] = new Plane(positions[i], axisY, Vector3D.Cross(tangents[i], axisY));
             }
 
             return stack;
