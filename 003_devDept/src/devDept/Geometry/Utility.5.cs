@@ -489,7 +489,7 @@ namespace devDept.Geometry
                 GetOrderedTangentCircles(first,second,radius,3,1,firstIsLarger,out tangents);
                 result[0]=tangents[0];
                 result[1]=tangents[1];
-                midCenter=smallCenter+(lowerLimit-smallRadius)*direction;
+                midCenter=smallCenter+lowerLimit*direction;
                 axis=!firstIsLarger?new Vector3D((Point3D)midCenter.Clone(),(Point3D)first.Center.Clone()):new Vector3D((Point3D)first.Center.Clone(),(Point3D)midCenter.Clone());
                 Plane midPlane=new Plane(midCenter,axis,Vector3D.Cross(first.Plane.AxisZ,axis));
                 result[2]=new GCircle(midPlane,midCenter,upperLimit);
@@ -600,15 +600,15 @@ namespace devDept.Geometry
                 Plane planeB=new Plane(pointB,axisB,Vector3D.Cross(first.Plane.AxisZ,axisB));
                 circleA=new GCircle(planeA,pointA,radius);
                 circleB=new GCircle(planeB,pointB,radius);
-                // Both branches store circleA at index 0, so the two orders give the same result.
+                // The circle with the larger projection along the normal goes to index 0.
                 if(projectionA>projectionB)
                 {
                     result[0]=circleA;
                     result[1]=circleB;
                     return true;
                 }
-                result[1]=circleB;
-                result[0]=circleA;
+                result[1]=circleA;
+                result[0]=circleB;
                 return true;
             }
             return false;
@@ -825,7 +825,7 @@ namespace devDept.Geometry
         }
         /// <summary>
         /// Rotates the plane onto XY and triangulates the resulting 2D coordinates. The returned
-        /// triangles index into each loop's position, not into vertexList. Z is dropped, so the
+        /// triangles index into each loop's position, not into vertexList. The rotated Z is dropped, so the
         /// vertices must lie in pln.
         /// </summary>
         public static IndexTriangle[] MakeFace(Plane pln,IList<int> outerLoop,IList<IList<int>> innerLoops,IList<Point3D> vertexList)
@@ -840,9 +840,9 @@ namespace devDept.Geometry
             for(vertexIndex=0;vertexIndex<outerLoop.Count;vertexIndex++)
             {
                 coords=vertexList[outerLoop[vertexIndex]].ToArray();
-                // Only X and Y are passed into the transform, so the input points are treated as
-                // already lying in z=0 before rotation.
-                outerPoints[vertexIndex]=transform*new Point3D(coords[0],coords[1]);
+                // All three coordinates are passed into the transform, and only X and Y of the
+                // rotated point are kept.
+                outerPoints[vertexIndex]=transform*new Point3D(coords[0],coords[1],coords[2]);
             }
             innerPoints=null;
             double[] innerCoords;
@@ -855,7 +855,7 @@ namespace devDept.Geometry
                     for(innerIndex=0;innerIndex<innerLoops[loopIndex].Count;innerIndex++)
                     {
                         innerCoords=vertexList[innerLoops[loopIndex][innerIndex]].ToArray();
-                        innerPoints[loopIndex][innerIndex]=transform*new Point2D(innerCoords[0],innerCoords[1]);
+                        innerPoints[loopIndex][innerIndex]=transform*new Point3D(innerCoords[0],innerCoords[1],innerCoords[2]);
                     }
                 }
             }
