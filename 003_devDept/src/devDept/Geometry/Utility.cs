@@ -807,10 +807,10 @@ namespace devDept.Geometry
             foreach (IGCurve li1 in lines1)
                 foreach (IGCurve li2 in lines2)
                 {
-                    // A line pair solved directly adds its points, and the other pieces of lines2
-                    // are then not visited for this li1.
+                    // A line pair solved directly adds its points, and the loop moves on to the
+                    // next piece of lines2 for this li1.
                     if (GLine.TryIntersectLines(li1, li2, points, 0))
-                        break;
+                        continue;
                     IGCurve[] lines1decomposed = new IGCurve[1];
                     IGCurve[] lines2decomposed = new IGCurve[1];
 
@@ -921,7 +921,13 @@ namespace devDept.Geometry
             nli1.ControlBoundingBox(maxGap, out bBoxMin1, out bBoxMax1);
             nli2.ControlBoundingBox(maxGap, out bBoxMin2, out bBoxMax2);
             if (!DoOverlapOrTouch(bBoxMin1, bBoxMax1, bBoxMin2, bBoxMax2))
+            {
+                if (ed1 != null)
+                    ((GEntity)C1).EntityData = ed1;
+                if (ed2 != null)
+                    ((GEntity)C2).EntityData = ed2;
                 return new Point3D[] { };
+            }
             double tol;
             Size3D size1 = new Size3D(bBoxMin1, bBoxMax1);
             Size3D size2 = new Size3D(bBoxMin2, bBoxMax2);
