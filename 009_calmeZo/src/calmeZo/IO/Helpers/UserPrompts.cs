@@ -85,7 +85,7 @@ namespace calmeZo.IO.Helpers
         /// </summary>
         public static SaveFileDialog SaveFileDialogObject(string title, string filter, string suggestedFileName, string initialDirectory, int defaultExtension)
         {
-            using (var dialog = SaveFileDialogObject(title, filter, suggestedFileName, initialDirectory))
+            var dialog = SaveFileDialogObject(title, filter, suggestedFileName, initialDirectory);
             {
                 //Default extension index not recommended for -1 or 0.  shoudl not be set even if specified.
                 //If value is 0, then use default value assigned as per expert recommendations
@@ -104,7 +104,7 @@ namespace calmeZo.IO.Helpers
         /// </summary>
         public static SaveFileDialog SaveFileDialogObject(string title, string filter, string suggestedFileName, string initialDirectory)
         {
-            using (var dialog = GetBaseSaveFileDialogPrompt(title, filter))
+            var dialog = GetBaseSaveFileDialogPrompt(title, filter);
             {
                 if (!string.IsNullOrEmpty(suggestedFileName))
                 {
