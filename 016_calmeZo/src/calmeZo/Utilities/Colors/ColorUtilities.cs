@@ -124,12 +124,7 @@ namespace calmeZo.Utilities.Colors
             // Color["Red"].
             Regex regexQute = new Regex("Color\\[\\\"?'?([a-zA-Z]+)'?\\\"?\\]");
             Match match = regexQute.Match(colorString);
-            if (!match.Success)
-            {
-                return null;
-            }
-
-            string quote = match.Groups[1].Value;
+            string quote = match.Success ? match.Groups[1].Value : string.Empty;
             string[] names = Enum.GetNames(typeof(KnownColor));
             // Names are compared against KnownColor ignoring case, so "red" resolves to Red.
             string color_name = names.FirstOrDefault(a => String.Compare(a, quote, StringComparison.OrdinalIgnoreCase) == 0);
@@ -139,20 +134,20 @@ namespace calmeZo.Utilities.Colors
             }
 
             Regex regexNumber = new Regex("Color\\[(\\d+),\\s?(\\d+),\\s?(\\d+)\\s?(,\\s?(\\d+))?\\]", RegexOptions.IgnoreCase);
-            Match match_number = regexNumber.Match(quote);
+            Match match_number = regexNumber.Match(colorString);
             if (match_number.Success)
             {
                 int r = int.Parse(match_number.Groups[1].Value);
                 int g = int.Parse(match_number.Groups[2].Value);
                 int b = int.Parse(match_number.Groups[3].Value);
-                int a = int.Parse(match_number.Groups[4].Value);
+                int a = match_number.Groups[5].Success ? int.Parse(match_number.Groups[5].Value) : 255;
                 int maxColor = 255;
                 if (r > maxColor || g > maxColor || b > maxColor || a > maxColor)
                 {
                     return null;
                 }
 
-                return Color.FromArgb(r, g, b, a);
+                return Color.FromArgb(a, r, g, b);
             }
 
             return null;
