@@ -29,7 +29,9 @@ namespace calmeZo.Utilities.Extensions
             Type type = value.GetType();
             MemberInfo[] memberInfoArray = type.GetMember(value.ToString());
             if (memberInfoArray.Length == 0) return value.ToString();
-            object[] objArray = memberInfoArray[0].GetCustomAttributes(attributeType, false);
+            object[] objArray = memberInfoArray[0].GetCustomAttributes(attributeType, false)
+                .Where(a => attributeType == typeof(PluralDescriptionAttribute) || !(a is PluralDescriptionAttribute))
+                .ToArray();
             if (!objArray.Any<object>()) return value.ToString();
 
             // The cast also works for PluralDescriptionAttribute, because it derives from
