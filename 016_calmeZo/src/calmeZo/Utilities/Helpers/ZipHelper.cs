@@ -74,8 +74,10 @@ namespace calmeZo.Utilities.Helpers
         public static String Compress(IList<String> files)
         {
             // GetTempFileName creates an empty .tmp file; the returned path is the .zip variant,
-            // so the .tmp file itself stays on disk.
-            String archiveFilePath = System.IO.Path.GetTempFileName().Replace(".tmp", ".zip");
+            // so the .tmp file itself is removed here.
+            String tempFilePath = System.IO.Path.GetTempFileName();
+            File.Delete(tempFilePath);
+            String archiveFilePath = tempFilePath.Replace(".tmp", ".zip");
 
             // Delete the zip file if it somehow exists
             if (File.Exists(archiveFilePath))
