@@ -125,11 +125,11 @@ namespace calmeZo.Utilities.Serialization.Binary
                 return null;
             }
 
-            using (var stream = new MemoryStream(imgBytes))
+            // The stream stays open because the image reads from it for its whole lifetime.
+            var stream = new MemoryStream(imgBytes);
             {
                 // The returned Image is owned by the caller.
                 var converted = Image.FromStream(stream);
-                stream.Dispose();
 
                 return converted;
             }
