@@ -1,5 +1,6 @@
 using System.Collections.Generic;
 using System.Drawing;
+using System.Globalization;
 using System.IO;
 using System.Linq;
 using System.Net.Mail;
@@ -190,9 +191,9 @@ namespace calmeZo.Utilities.Strings {
 		[MethodImpl(MethodImplOptions.NoInlining)]
 		public static bool TryInvariantCultureDoubleParse(this string input, ref double output)
 		{
-			// Parses with the current culture first; only if that fails are the text forms for
+			// Parses with the invariant culture first; only if that fails are the text forms for
 			// infinity checked, ignoring case.
-			if ( double.TryParse(input, out output) )
+			if ( double.TryParse(input, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out output) )
 				return true;
 
 			if (string.Equals(input, EncryptedStringTable.LookupString(44), System.StringComparison.InvariantCultureIgnoreCase) ||
