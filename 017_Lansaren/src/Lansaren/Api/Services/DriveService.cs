@@ -183,7 +183,7 @@ namespace Lansaren.Api.Services
             // Serialized with Newtonsoft so that Json.NET attributes on Drive decide the wire
             // format. Indentation only adds whitespace to the body.
             var bodyText = JsonConvert.SerializeObject(drive, Formatting.Indented);
-            request.AddParameter("body", bodyText, ParameterType.RequestBody);
+            request.AddParameter("application/json", bodyText, ParameterType.RequestBody);
 
             // make the request
             var response = await _restClient.ExecuteAsync(request);
