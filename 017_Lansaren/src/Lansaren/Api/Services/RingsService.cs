@@ -29,7 +29,7 @@ namespace Lansaren.Api.Services
         {
             _restClient = restClient;
             _authenticationService = authenticationService;
-            _logger = logger;
+            _logger = logger ?? Log.Logger;
         }
 
         #region IRingsService Implementation
