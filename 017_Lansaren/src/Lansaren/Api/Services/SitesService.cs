@@ -78,7 +78,7 @@ namespace Lansaren.Api.Services
 
             // The body is parsed again with Newtonsoft.Json rather than using RestSharp's typed
             // Data, so both ExecuteAsync type arguments only shape the request.
-            result = JsonConvert.DeserializeObject<Site>(response.Content);
+            try { result = JsonConvert.DeserializeObject<Site>(response.Content); } catch (JsonException) { } catch (ArgumentNullException) { }
 
             if (result != null)
             {
@@ -102,7 +102,8 @@ namespace Lansaren.Api.Services
                 return new List<Site>();
             }
 
-            var result = JsonConvert.DeserializeObject<ICollection<Site>>(response.Content);
+            ICollection<Site> result = null;
+            try { result = JsonConvert.DeserializeObject<ICollection<Site>>(response.Content); } catch (JsonException) { } catch (ArgumentNullException) { }
 
             if (result != null)
             {
