@@ -29,7 +29,7 @@ namespace Lansaren.Api.Services
         public AuthenticationService(IRestClient restClient, ILogger logger = null)
         {
             _restClient = restClient;
-            _logger = logger;
+            _logger = logger ?? Log.Logger;
         }
 
         /// <summary>

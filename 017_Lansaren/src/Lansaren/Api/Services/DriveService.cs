@@ -43,7 +43,7 @@ namespace Lansaren.Api.Services
         {
             _restClient = restClient;
             _authenticationService = authenticationService;
-            _logger = logger;
+            _logger = logger ?? Log.Logger;
         }
         #endregion
 

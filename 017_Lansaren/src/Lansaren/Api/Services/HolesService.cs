@@ -35,7 +35,7 @@ namespace Lansaren.Api.Services
         {
             this.restClient = restClient;
             this.authenticationService = authenticationService;
-            this.logger = logger;
+            this.logger = logger ?? Log.Logger;
         }
 
         /// <summary>

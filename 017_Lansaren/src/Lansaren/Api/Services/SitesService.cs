@@ -24,7 +24,7 @@ namespace Lansaren.Api.Services
         {
             _client = client;
             _authenticationService = authenticationService;
-            _logger = logger;
+            _logger = logger ?? Log.Logger;
         }
 
         public async Task<Site> GetSiteAsync(int siteId)
