@@ -71,9 +71,9 @@ namespace Lansaren.Api.Services
                 return null;
             }
 
-            // A body of "null" or an empty body deserializes to null and is handled below;
-            // malformed JSON throws from this call instead.
-            var holeInformation = JsonConvert.DeserializeObject<Hole>(response.Content);
+            // A body of "null", an empty or a malformed body gives null and is handled below.
+            Hole holeInformation = null;
+            try { holeInformation = JsonConvert.DeserializeObject<Hole>(response.Content); } catch (JsonException) { }
             if (holeInformation == null)
             {
                 this.logger.Information("Parse error to rest model returned a not null object.");
