@@ -8,6 +8,8 @@ using System.Net.Sockets;
 using Lansaren.Api.Services;
 using Lansaren.Data.Entities;
 using LansarenStub;
+using Newtonsoft.Json.Linq;
+using RestSharp;
 using Xunit;
 
 namespace LansarenApiTests
@@ -29,6 +31,18 @@ namespace LansarenApiTests
         public void WrongPasswordIsRefused()
         {
             RunAgainstService(SignInWithWrongPassword);
+        }
+
+        [Fact]
+        public void RingsServiceBuiltWithoutLoggerReadsRing()
+        {
+            RunAgainstService(ReadRingWithoutLogger);
+        }
+
+        [Fact]
+        public void SiteTheClientCannotReadGivesNullAndEmptyList()
+        {
+            RunAgainstService(ReadUnreadableSite);
         }
 
         private static void SignInAndSendRing()
@@ -54,6 +68,29 @@ namespace LansarenApiTests
             Assert.All(holes, h => Assert.Equal(posted.Id, h.RingId));
             var hole = LansarenService.HolesService.GetHoleAsync(holes.Single(h => h.Name == "H1").Id).GetAwaiter().GetResult();
             Assert.Equal(12.5, hole.TargetLength);
+        }
+
+        private static void ReadRingWithoutLogger()
+        {
+            LansarenService.AuthenticationService.LoginAsync("driller", "s3cret").GetAwaiter().GetResult();
+            var posted = LansarenService.RingsService.PostRingAsync(new Ring { Name = "R8" }).GetAwaiter().GetResult();
+
+            var rings = new RingsService(new RestClient(), LansarenService.AuthenticationService);
+
+            Assert.Equal("R8", rings.GetRingAsync(posted.Id).GetAwaiter().GetResult().Name);
+        }
+
+        private static void ReadUnreadableSite()
+        {
+            LansarenService.AuthenticationService.LoginAsync("driller", "s3cret").GetAwaiter().GetResult();
+            // The service answers 200 with a site whose name is not text.
+            var request = LansarenService.AuthenticationService.CreateAuthenticatedRequestOnResource(Method.POST, LansarenService.ApiUrl + LansarenService.SitesUri);
+            request.AddParameter("application/json", "{\"name\":{\"first\":\"North\"}}", ParameterType.RequestBody);
+            var id = JObject.Parse(new RestClient().Execute(request).Content)["id"];
+
+            var sites = LansarenService.SitesService;
+            Assert.Null(sites.GetSiteAsync((int)id).GetAwaiter().GetResult());
+            Assert.Empty(sites.GetSitesAsync().GetAwaiter().GetResult());
         }
 
         private static void SignInWithWrongPassword()
@@ -92,6 +129,7 @@ namespace LansarenApiTests
             config.AppSettings.Settings.Add("ExactareSuffixAccessTokenUrl", "/token");
             config.AppSettings.Settings.Add("ExactareRingsUri", "/rings");
             config.AppSettings.Settings.Add("ExactareHolesUri", "/holes");
+            config.AppSettings.Settings.Add("ExactareSitesUri", "/sites");
             config.Save();
 
             var domain = AppDomain.CreateDomain("LansarenClient", null, new AppDomainSetup { ApplicationBase = setup.ApplicationBase, ConfigurationFile = configFile });
