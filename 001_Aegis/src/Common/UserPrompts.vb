@@ -158,26 +158,24 @@ Namespace Common
         End Function
 
         Public Shared Function SaveFileDialogObject(ByVal parent As Form, ByVal title As String, ByVal filter As String, ByVal suggestedFileName As String, ByVal initialDirectory As String) As SaveFileDialog
-            Using sd As SaveFileDialog = SaveFileDialogObject(title, filter)
-                If Not String.IsNullOrEmpty(suggestedFileName) Then
-                    sd.FileName = suggestedFileName
-                End If
-                If Directory.Exists(initialDirectory) Then
-                    sd.InitialDirectory = initialDirectory
-                End If
-                Return sd
-            End Using
+            Dim sd As SaveFileDialog = SaveFileDialogObject(title, filter)
+            If Not String.IsNullOrEmpty(suggestedFileName) Then
+                sd.FileName = suggestedFileName
+            End If
+            If Directory.Exists(initialDirectory) Then
+                sd.InitialDirectory = initialDirectory
+            End If
+            Return sd
         End Function
 
         Public Shared Function SaveFileDialogObject(ByVal parent As Form, ByVal title As String, ByVal filter As String, ByVal suggestedFileName As String, ByVal initialDirectory As String, ByVal default_extension As Integer) As SaveFileDialog
-            Using sd As SaveFileDialog = SaveFileDialogObject(parent, title, filter, suggestedFileName, initialDirectory)
-                ' FilterIndex is 1-based. Zero or negative values keep the dialog's default
-                ' filter.
-                If default_extension >= 1 Then
-                    sd.FilterIndex = default_extension
-                End If
-                Return sd
-            End Using
+            Dim sd As SaveFileDialog = SaveFileDialogObject(parent, title, filter, suggestedFileName, initialDirectory)
+            ' FilterIndex is 1-based. Zero or negative values keep the dialog's default
+            ' filter.
+            If default_extension >= 1 Then
+                sd.FilterIndex = default_extension
+            End If
+            Return sd
         End Function
 
         Private Shared Function OpenFileDialogObject(ByVal title As String, ByVal filter As String) As OpenFileDialog
