@@ -68,6 +68,7 @@ namespace Tests.Licensing
         {
             Assert.Equal("Master Certificate", CertificateType.MasterCertificate.GetDescription());
             Assert.Equal("Signing Certificates", CertificateType.SigningCertificate.GetPluralDescription());
+            Assert.Equal("Signing Certificate", CertificateType.SigningCertificate.GetDescription());
             Assert.Equal("24 hours", CheckoutTime.TwentyFourHours.GetDescription());
         }
 

@@ -8,6 +8,7 @@ using calmeZo.Utilities.Colors;
 using calmeZo.Utilities.Extensions;
 using calmeZo.Utilities.Logging;
 using calmeZo.Utilities.Serialization.Binary;
+using calmeZo.Utilities.Strings;
 using Microsoft.Extensions.Configuration;
 using Xunit;
 
@@ -72,6 +73,23 @@ namespace Tests.Utilities
             Assert.False(3.0.OutsideRange(2.0, 5.0));
             Assert.False(double.NaN.InsideRange(2.0, 5.0));
         }
+
+        [Fact]
+        public void InvariantParseReadsADotDecimalUnderACommaCulture()
+        {
+            var culture = System.Threading.Thread.CurrentThread.CurrentCulture;
+            System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("de-DE");
+            try
+            {
+                double value = 0;
+                Assert.True("2.5".TryInvariantCultureDoubleParse(ref value));
+                Assert.Equal(2.5, value);
+            }
+            finally
+            {
+                System.Threading.Thread.CurrentThread.CurrentCulture = culture;
+            }
+        }
     }
 
     public class ColorTests
@@ -108,6 +126,13 @@ namespace Tests.Utilities
             Assert.False(Color.Red.Equals(Color.FromArgb(255, 0, 0)));
             Assert.Equal(Color.Red, ColorUtilities.ColorFromData("Color[\"red\"]"));
             Assert.Null(ColorUtilities.ColorFromData("Red"));
+        }
+
+        [Fact]
+        public void ColorFromDataReadsNumericChannelsWithAnOptionalAlpha()
+        {
+            Assert.Equal(Color.FromArgb(140, 245, 240, 210).ToArgb(), ColorUtilities.ColorFromData("Color[245, 240, 210, 140]").Value.ToArgb());
+            Assert.Equal(Color.FromArgb(255, 10, 20, 30).ToArgb(), ColorUtilities.ColorFromData("Color[10,20,30]").Value.ToArgb());
         }
     }
 
