@@ -85,13 +85,7 @@ Namespace Common
         End Function
 
         Public Shared Function SaveFileDialogPrompt(ByVal parent As Form, ByVal title As String, ByVal filter As String, ByVal suggestedFileName As String, ByVal initialDirectory As String, ByVal prompt_to_overwrite_existing As Boolean) As String
-            Using sd As SaveFileDialog = SaveFileDialogObject(title, filter)
-                If Not String.IsNullOrEmpty(suggestedFileName) Then
-                    sd.FileName = suggestedFileName
-                End If
-                If Directory.Exists(initialDirectory) Then
-                    sd.InitialDirectory = initialDirectory
-                End If
+            Using sd As SaveFileDialog = SaveFileDialogObject(parent, title, filter, suggestedFileName, initialDirectory)
                 ' Replaces the OverwritePrompt = True default set by the factory.
                 sd.OverwritePrompt = prompt_to_overwrite_existing
                 If sd.ShowDialog(parent) = DialogResult.OK Then
@@ -143,13 +137,7 @@ Namespace Common
         End Function
 
         Public Shared Function SaveFileDialogPromptForUserControl(ByVal parent As UserControl, ByVal title As String, ByVal filter As String, ByVal suggestedFileName As String, ByVal initialDirectory As String) As String
-            Using sd As SaveFileDialog = SaveFileDialogObject(title, filter)
-                If Not String.IsNullOrEmpty(suggestedFileName) Then
-                    sd.FileName = suggestedFileName
-                End If
-                If Directory.Exists(initialDirectory) Then
-                    sd.InitialDirectory = initialDirectory
-                End If
+            Using sd As SaveFileDialog = SaveFileDialogObject(Nothing, title, filter, suggestedFileName, initialDirectory)
                 If sd.ShowDialog(parent) = DialogResult.OK Then
                     Return sd.FileName
                 End If
