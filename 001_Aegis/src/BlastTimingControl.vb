@@ -568,7 +568,7 @@ Partial Public Class BlastTimingControl
 
 					For Each primePoint In drawnCharge.primingPoints
 						' When primer time is NaN, charge start time is returned above
-						If primePoint.PrimeTime = startTime Then Continue For ' Skip drawing of the first ppoint to let charge time be drawn. (Issue #50463)
+						If primePoint.PrimeTime = startTime Then Continue For ' Skip drawing of the first ppoint to let charge time be drawn.
 						Dim x = (primePoint.PrimeTime - timeScaleMin) / (timeScaleRange) * (Me.ColumnHeader.Bounds.Width - 2)
 						g.DrawSafeLine(Pens.DarkGray, Me.Bounds.X + CInt(x), Me.Bounds.Y + 1, Me.Bounds.X + CInt(x), Me.Bounds.Bottom - 3)
 					Next
@@ -638,7 +638,7 @@ Partial Public Class BlastTimingControl
 
 						For Each primePoint In deckCharge.primingPoints
 							' When primer time is NaN, charge start time is returned above
-							If primePoint.PrimeTime = startTime Then Continue For ' Skip drawing of the first ppoint to let charge time be drawn. (Issue #50463)
+							If primePoint.PrimeTime = startTime Then Continue For ' Skip drawing of the first ppoint to let charge time be drawn.
 							Dim x = (primePoint.PrimeTime - timeScaleMin) / (timeScaleRange) * (Me.ColumnHeader.Bounds.Width - 2)
 							g.DrawSafeLine(Pens.DarkGray, Me.Bounds.X + CInt(x), Me.Bounds.Y + 1, Me.Bounds.X + CInt(x), Me.Bounds.Bottom - 3)
 						Next
