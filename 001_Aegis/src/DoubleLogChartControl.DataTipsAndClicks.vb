@@ -26,7 +26,8 @@ Partial Public Class DoubleLogChartControl
     ''' The first entry is read as the major line set by the data-point tips.
     ''' </summary>
     ' LineSetList, XMin, XMax, DataPointColor, FitSeries and MarkerList are the control's own
-    ' properties (DoubleLogChartControl.2, .3, .4 and .5).
+    ' properties (DoubleLogChartControl.ScalingAndConverters, .ColorsAndLineStyles,
+    ' .SeriesAndLegendOptions and .StrengthsAndMarkers).
 
 #End Region
 
