@@ -333,7 +333,7 @@ Partial Public Class HoleLayoutControl
       DrawChargeSpacing(e.Graphics, _selectedCharge.toe, toeSpacing, _selectedCharge.Explosive.Color)
     End If
     ' The drag step painted, the next mouse move may edit again.
-    ydq = False
+    _dragStepPending = False
   End Sub
 
   Protected Overrides Sub OnPropertyChanged(propertyName As String)

@@ -12,41 +12,41 @@ Imports UUBase
 Partial Public Class HoleLayoutControl
     Inherits StopeSectionControl2
 
-    Private ydq As Boolean
+    Private _dragStepPending As Boolean
 
-    Private Function ygu(ByVal a As Point) As Hole
+    Private Function DragHoleMiddle(ByVal location As Point) As Hole
         Dim hole As Hole
-        Dim point As PointF = _renderer.screenTo2DModel(a.X, a.Y)
+        Dim point As PointF = _renderer.screenTo2DModel(location.X, location.Y)
         Dim plane As Plane3 = _ringEntity.Ring.plane
         ' Holding Control keeps the hole's original length: the new hole is cut back or extended
         ' along its new direction to _selectedHole.length.
         If ModifierKeys = System.Windows.Forms.Keys.Control Then
             Me.Cursor = Cursors.Cross
-            Dim hole2 As Hole = ygv(_ringEntity, _selectedHole, a, _start, _startWorld)
+            Dim hole2 As Hole = RedrillMovedHole(_ringEntity, _selectedHole, location, _start, _startWorld)
             If hole2 IsNot Nothing Then
                 hole2.Toe = New Line(hole2.Collar, hole2.Toe).getPointAt(_selectedHole.length)
             End If
             hole = hole2
         Else
-            hole = ygv(_ringEntity, _selectedHole, a, _start, _startWorld)
+            hole = RedrillMovedHole(_ringEntity, _selectedHole, location, _start, _startWorld)
         End If
         Return hole
     End Function
 
-    Private Function ygv(ByVal a As RingEntity, ByVal b As Hole, ByVal c As Point, ByVal d As PointF, ByVal e As Point3) As Hole
-        If a Is Nothing Then Return Nothing
+    Private Function RedrillMovedHole(ByVal entity As RingEntity, ByVal draggedHole As Hole, ByVal location As Point, ByVal dragStart As PointF, ByVal dragStartWorld As Point3) As Hole
+        If entity Is Nothing Then Return Nothing
         If SelectedHole Is Nothing Then Return Nothing
-        If e Is Nothing Then Return Nothing
+        If dragStartWorld Is Nothing Then Return Nothing
         ' The offset is measured from the drag start (_start), not the previous mouse event, so each
         ' move applies the total drag to the start point _startWorld.
-        Dim val As VectorF = VectorF.FromDifferenceOf(_renderer.screenTo2DModel(c.X, c.Y), d)
-        Dim plane As Plane3 = a.Ring.plane
-        Dim point2 As PointF = _renderer.To2d(e)
+        Dim val As VectorF = VectorF.FromDifferenceOf(_renderer.screenTo2DModel(location.X, location.Y), dragStart)
+        Dim plane As Plane3 = entity.Ring.plane
+        Dim point2 As PointF = _renderer.To2d(dragStartWorld)
         Dim movedPoint As Point3 = plane.project(_renderer.Model2DToWorld(point2 + val))
-        Dim pivotingRegion As PivotingRegion2 = a.PivotingRegion
+        Dim pivotingRegion As PivotingRegion2 = entity.PivotingRegion
         ' The drag line runs from the moved collar point to the hole's original toe, flattened
         ' onto the ring plane.
-        Dim dragLine As New Line(movedPoint, plane.project(b.Toe))
+        Dim dragLine As New Line(movedPoint, plane.project(draggedHole.Toe))
         Dim point As Point3 = pivotingRegion.FindNearestPivot(dragLine)
         ' In an Auto region, a pivot that is not on the drag line is walked toward the cursor.
         ' Each pass steps 0.01 from the last pivot toward the moved point and looks for the
@@ -54,42 +54,42 @@ Partial Public Class HoleLayoutControl
         ' after 200 passes.
         If pivotingRegion.PivotRegionType = PivotingRegion2.TypeOfPivotRegion.Auto AndAlso Line.getDistance(point, dragLine) > 0.00001 Then
             Dim point4 As Point3
-            point4 = If(b.PivotPoint Is Nothing, pivotingRegion.FindNearestPivot(New Line(b.Collar, b.Toe)), b.PivotPoint)
+            point4 = If(draggedHole.PivotPoint Is Nothing, pivotingRegion.FindNearestPivot(New Line(draggedHole.Collar, draggedHole.Toe)), draggedHole.PivotPoint)
             Dim vector As Vector3 = (movedPoint - point4).norm()
-            point = pivotingRegion.FindNearestPivot(New Line(point4 + 0.01 * vector, b.Toe))
+            point = pivotingRegion.FindNearestPivot(New Line(point4 + 0.01 * vector, draggedHole.Toe))
             Dim i As Integer = 1
             While Point3.distanceBetween(point4, point) > 0.00001 And i < 200
                 point4 = point
                 vector = (movedPoint - point4).norm()
-                point = pivotingRegion.FindNearestPivot(New Line(point4 + 0.01 * vector, b.Toe))
+                point = pivotingRegion.FindNearestPivot(New Line(point4 + 0.01 * vector, draggedHole.Toe))
                 i += 1
             End While
         End If
         ' The redrilled hole goes through the chosen pivot but keeps the direction of the hole
         ' being dragged.
-        dragLine = New Line(point, b.Direction)
+        dragLine = New Line(point, draggedHole.Direction)
         ' The Contains check keeps each pivot in the ring's list only once.
-        If Not a.Ring.PivotPoints.Contains(point) Then
-            a.Ring.PivotPoints.Add(point)
+        If Not entity.Ring.PivotPoints.Contains(point) Then
+            entity.Ring.PivotPoints.Add(point)
         End If
         ' The placement boundary is passed as extra segments only when the pivoting region is used
         ' as the drift.
-        Dim hole As Hole = a.RingSet.RingGenerator.DrillHole(dragLine, b.Radius, plane, a.RingSet.Drill.MaximumHoleLength, a.DrillingParameters, If(a.UsePivotingRegionAsDrift, a.PivotingRegion.PlacementBoundary(a.getPlane()).GetSegments(), Nothing))
+        Dim hole As Hole = entity.RingSet.RingGenerator.DrillHole(dragLine, draggedHole.Radius, plane, entity.RingSet.Drill.MaximumHoleLength, entity.DrillingParameters, If(entity.UsePivotingRegionAsDrift, entity.PivotingRegion.PlacementBoundary(entity.getPlane()).GetSegments(), Nothing))
         If (hole IsNot Nothing) Then hole.PivotPoint = Nothing
         Return hole
     End Function
 
-    Private Function ygw(ByVal a As Point) As Hole
+    Private Function DragSelectedHolePivot(ByVal location As Point) As Hole
         If ModifierKeys = System.Windows.Forms.Keys.Control Then
             Me.Cursor = Cursors.Cross
-            DragHolePivotKeepingDirection(_ringEntity, _selectedHole, a, _start, _startWorld)
+            DragHolePivotKeepingDirection(_ringEntity, _selectedHole, location, _start, _startWorld)
             Return Nothing
         End If
-        Return DragHolePivot(_ringEntity, _selectedHole, a, _start)
+        Return DragHolePivot(_ringEntity, _selectedHole, location, _start)
     End Function
 
-    Private Sub ygx(ByVal a As Point)
-        Dim val As VectorF = VectorF.FromDifferenceOf(_renderer.screenTo2DModel(a.X, a.Y), _start)
+    Private Sub DragChargeCollar(ByVal location As Point)
+        Dim val As VectorF = VectorF.FromDifferenceOf(_renderer.screenTo2DModel(location.X, location.Y), _start)
         Dim point3 As Point3 = _startWorld + _renderer.Model2DToWorld(val)
         Dim point4 As Point3 = _selectedCharge.Hole.Polyline.getProjectedPointOf(point3)
         Dim num As Double = _selectedCharge.Hole.Polyline.getProjectionComponent(point4)
@@ -103,8 +103,8 @@ Partial Public Class HoleLayoutControl
         _selectedCharge.UpdateCollar(num)
     End Sub
 
-    Private Sub ygy(ByVal a As Point)
-        Dim val As VectorF = VectorF.FromDifferenceOf(_renderer.screenTo2DModel(a.X, a.Y), _start)
+    Private Sub DragChargeToe(ByVal location As Point)
+        Dim val As VectorF = VectorF.FromDifferenceOf(_renderer.screenTo2DModel(location.X, location.Y), _start)
         Dim point3 As Point3 = _startWorld + _renderer.Model2DToWorld(val)
         Dim point4 As Point3 = _selectedCharge.Hole.Polyline.getProjectedPointOf(point3)
         Dim num As Double = _selectedCharge.Hole.Polyline.getProjectionComponent(point4)
@@ -117,9 +117,9 @@ Partial Public Class HoleLayoutControl
         _selectedCharge.UpdateToe(num)
     End Sub
 
-    Private Sub ygz(ByVal a As Point)
+    Private Sub DragPrimer(ByVal location As Point)
         If _startWorld Is Nothing OrElse _holePoint Is Nothing OrElse _holePoint.Charge Is Nothing OrElse _holePoint.Charge.Hole Is Nothing Then Return
-        Dim val As VectorF = VectorF.FromDifferenceOf(_renderer.screenTo2DModel(a.X, a.Y), _start)
+        Dim val As VectorF = VectorF.FromDifferenceOf(_renderer.screenTo2DModel(location.X, location.Y), _start)
         Dim point3 As Point3 = _startWorld + _renderer.Model2DToWorld(val)
         Dim point4 As Point3 = _holePoint.Charge.chargePolyline.getProjectedPointOf(point3)
         ' Position is counted back from the end of the charge polyline. For example, a length of
@@ -129,7 +129,7 @@ Partial Public Class HoleLayoutControl
         ' Small moves under 0.25 are ignored unless this primer is _selectedPrimer, so the primer does not
         ' jitter at drag start.
         If _holePoint Is _selectedPrimer OrElse System.Math.Abs(_holePoint.relativePosition - num) > 0.25 Then
-            ydq = True
+            _dragStepPending = True
             _holePoint.relativePosition = num
             SelectedPrimer = _holePoint
             _ringEntity.PrimersManuallyChanged()
@@ -137,35 +137,35 @@ Partial Public Class HoleLayoutControl
         End If
     End Sub
 
-    Private Sub yha(ByVal a As Double, ByVal b As Line, ByVal c As Integer)
+    Private Sub SetSlotDeckCollar(ByVal distance As Double, ByVal deckLine As Line, ByVal deckIndex As Integer)
         ' The collar must stay at least MinChargeLength (plus 1e-6) before the deck toe, and not
         ' pass the next deck's toe.
-        a = System.Math.Min(a, b.getProjectionComponentOf(_selectedSlotDeck.Toe) - _ringEntity.SlotParameters.MinChargeLength - 0.000001)
-        If (_ringEntity.Ring.Slot.Decks.Count > c + 1) Then
-            a = System.Math.Max(a, b.getProjectionComponentOf(_ringEntity.Ring.Slot.Decks(c + 1).Toe))
+        distance = System.Math.Min(distance, deckLine.getProjectionComponentOf(_selectedSlotDeck.Toe) - _ringEntity.SlotParameters.MinChargeLength - 0.000001)
+        If (_ringEntity.Ring.Slot.Decks.Count > deckIndex + 1) Then
+            distance = System.Math.Max(distance, deckLine.getProjectionComponentOf(_ringEntity.Ring.Slot.Decks(deckIndex + 1).Toe))
         End If
         ' The parameter is stored as the negated signed distance from the slot coordinate plane.
-        _selectedSlotDeck.CollarParameter = -CType(_ringEntity.Ring.Slot.Coordinates, Plane3).signedDistanceTo(b.getPointAt(a))
+        _selectedSlotDeck.CollarParameter = -CType(_ringEntity.Ring.Slot.Coordinates, Plane3).signedDistanceTo(deckLine.getPointAt(distance))
     End Sub
 
-    Private Sub yhb(ByVal a As Double, ByVal b As Line, ByVal c As Integer)
+    Private Sub SetSlotDeckToe(ByVal distance As Double, ByVal deckLine As Line, ByVal deckIndex As Integer)
         ' The toe must stay at least MinChargeLength (plus 1e-6) past the deck collar, and not
         ' pass the previous deck's collar.
-        a = System.Math.Max(a, b.getProjectionComponentOf(_selectedSlotDeck.Collar) + _ringEntity.SlotParameters.MinChargeLength + 0.000001)
-        If (c > 0) Then
-            a = System.Math.Min(a, b.getProjectionComponentOf(_ringEntity.Ring.Slot.Decks(c - 1).Collar))
+        distance = System.Math.Max(distance, deckLine.getProjectionComponentOf(_selectedSlotDeck.Collar) + _ringEntity.SlotParameters.MinChargeLength + 0.000001)
+        If (deckIndex > 0) Then
+            distance = System.Math.Min(distance, deckLine.getProjectionComponentOf(_ringEntity.Ring.Slot.Decks(deckIndex - 1).Collar))
         End If
-        _selectedSlotDeck.ToeParameter = -CType(_ringEntity.Ring.Slot.Coordinates, Plane3).signedDistanceTo(b.getPointAt(a))
+        _selectedSlotDeck.ToeParameter = -CType(_ringEntity.Ring.Slot.Coordinates, Plane3).signedDistanceTo(deckLine.getPointAt(distance))
     End Sub
 
 
-    Private Sub yhc(ByVal a As ActionType, ByVal b As Point)
-        If Not (a = HoleLayoutControl.ActionType.DraggingSlotToe) Or _ringEntity.Ring.Slot.ContainsLockedHoles Then Return
+    Private Sub DragSlotToeToLength(ByVal action As ActionType, ByVal location As Point)
+        If Not (action = HoleLayoutControl.ActionType.DraggingSlotToe) Or _ringEntity.Ring.Slot.ContainsLockedHoles Then Return
         Try
-            Dim c As System.Drawing.PointF = _renderer.screenTo2DModel(b.X, b.Y)
-            Dim val As VectorF = VectorF.FromDifferenceOf(c, _start)
+            Dim cursorModelPoint As System.Drawing.PointF = _renderer.screenTo2DModel(location.X, location.Y)
+            Dim val As VectorF = VectorF.FromDifferenceOf(cursorModelPoint, _start)
             Dim plane As Plane3 = _ringEntity.Ring.plane
-            Dim point3 As Point3 = plane.project(_renderer.Model2DToWorld(c))
+            Dim point3 As Point3 = plane.project(_renderer.Model2DToWorld(cursorModelPoint))
             Dim line As New Line(_startWorld, point3)
             Dim coords As CoordinatePlane3 = Nothing
             Dim positiveComponents As SortedSet(Of Double) = Nothing
@@ -206,10 +206,10 @@ Partial Public Class HoleLayoutControl
         End Try
     End Sub
 
-    Private Sub yhd(ByVal a As ActionType, ByVal b As Point)
-        If Not (a = HoleLayoutControl.ActionType.DraggingSlotCollar OrElse a = ActionType.DraggingSlotToe) Or _ringEntity.Ring.Slot.ContainsLockedHoles Then Return
+    Private Sub DragSlot(ByVal action As ActionType, ByVal location As Point)
+        If Not (action = HoleLayoutControl.ActionType.DraggingSlotCollar OrElse action = ActionType.DraggingSlotToe) Or _ringEntity.Ring.Slot.ContainsLockedHoles Then Return
         Try
-            Dim val As UUBase.Common.Math.Geometry.VectorF = UUBase.Common.Math.Geometry.VectorF.FromDifferenceOf(_renderer.screenTo2DModel(b.X, b.Y), _start)
+            Dim val As UUBase.Common.Math.Geometry.VectorF = UUBase.Common.Math.Geometry.VectorF.FromDifferenceOf(_renderer.screenTo2DModel(location.X, location.Y), _start)
             Dim plane As Plane3 = _ringEntity.Ring.plane
             Dim point3 As Point3 = plane.project(_renderer.Model2DToWorld(_start + val))
             Dim line As New Line(point3, _startWorld)
@@ -218,7 +218,7 @@ Partial Public Class HoleLayoutControl
             If Not (pivotingRegion Is Nothing) Then
                 ' Dragging the collar moves the slot origin to the nearest pivot; dragging the toe
                 ' keeps the origin at the drag start.
-                If (a = ActionType.DraggingSlotCollar) Then
+                If (action = ActionType.DraggingSlotCollar) Then
                     Dim point As Point3 = pivotingRegion.FindNearestPivot(line)
                     Dim vector As Vector3 = line.Direction.crossProduct((-1 * plane.normal)).norm()
                     coords = New UUBase.Common.Math.Geometry.CoordinatePlane3(point, vector, (-1 * plane.normal))
@@ -247,11 +247,11 @@ Partial Public Class HoleLayoutControl
     End Sub
 
 
-    Private Sub yhe(ByVal a As ActionType, ByVal b As Point)
-        If a = ActionType.DraggingDrillRange OrElse a = ActionType.DraggingDrillRangeControlPoint Then
-            Dim val As VectorF = VectorF.FromDifferenceOf(_renderer.screenTo2DModel(b.X, b.Y), _start)
+    Private Sub DragDrillRange(ByVal action As ActionType, ByVal location As Point)
+        If action = ActionType.DraggingDrillRange OrElse action = ActionType.DraggingDrillRangeControlPoint Then
+            Dim val As VectorF = VectorF.FromDifferenceOf(_renderer.screenTo2DModel(location.X, location.Y), _start)
             Dim val2 As Vector3 = _renderer.Model2DToWorld(val)
-            If a = ActionType.DraggingDrillRange Then
+            If action = ActionType.DraggingDrillRange Then
                 ' The delta is applied to the region saved at drag start (_originalRegion), not the current
                 ' one, so moves do not accumulate.
                 _ringEntity.PivotingRegion = _originalRegion.Translate(val2)

@@ -255,18 +255,18 @@ Partial Public Class HoleLayoutControl
         If CurrentAction = ActionType.DraggingView Then
             If DragView(e.Location) Then Exit Sub
         ElseIf (CurrentAction = ActionType.DraggingHoleEnd OrElse CurrentAction = ActionType.DraggingHolePivot OrElse CurrentAction = ActionType.DraggingHoleMiddle) AndAlso _selectedHole IsNot Nothing Then
-            ' ydq is set before the work, so every later move returns here at once while it
+            ' _dragStepPending is set before the work, so every later move returns here at once while it
             ' stays True.
-            If ydq Then Exit Sub
-            ydq = True
+            If _dragStepPending Then Exit Sub
+            _dragStepPending = True
             Try
                 Dim hTemp As UUBase.Common.Core.Hole = Nothing
                 If CurrentAction = ActionType.DraggingHoleEnd Then
                     hTemp = DragHoleEnd(e.Location)
                 ElseIf CurrentAction = ActionType.DraggingHolePivot Then
-                    hTemp = ygw(e.Location)
+                    hTemp = DragSelectedHolePivot(e.Location)
                 ElseIf CurrentAction = ActionType.DraggingHoleMiddle Then
-                    hTemp = ygu(e.Location)
+                    hTemp = DragHoleMiddle(e.Location)
                 End If
                 ' A candidate of zero length is dropped, and the hole keeps its last applied
                 ' geometry.
@@ -287,25 +287,25 @@ Partial Public Class HoleLayoutControl
             End Try
             Exit Sub
         ElseIf (CurrentAction = ActionType.DraggingChargeCollar OrElse CurrentAction = ActionType.DraggingChargeToe) AndAlso _selectedCharge IsNot Nothing Then
-            If ydq Then Exit Sub
-            ydq = True
+            If _dragStepPending Then Exit Sub
+            _dragStepPending = True
             If CurrentAction = ActionType.DraggingChargeCollar Then
-                ygx(e.Location)
+                DragChargeCollar(e.Location)
             Else
-                ygy(e.Location)
+                DragChargeToe(e.Location)
             End If
             _ringEntity.ChargesManuallyChanged(New UUBase.Common.Core.Charge() {_selectedCharge})
             showMouseAnnotation(LengthToString(_selectedCharge.length))
             Refresh()
             Exit Sub
         ElseIf CurrentAction = ActionType.DraggingPrimer Then
-            If ydq Then Exit Sub
-            ygz(e.Location)
+            If _dragStepPending Then Exit Sub
+            DragPrimer(e.Location)
             Refresh()
             Exit Sub
         ElseIf CurrentAction = ActionType.DraggingSlotDeckCollar OrElse CurrentAction = ActionType.DraggingSlotDeckToe Then
-            If ydq Then Exit Sub
-            ydq = True
+            If _dragStepPending Then Exit Sub
+            _dragStepPending = True
             ' Without a selected slot deck the drag is cancelled instead of run against no
             ' deck.
             If SelectedSlotDeck Is Nothing Then
@@ -321,9 +321,9 @@ Partial Public Class HoleLayoutControl
             Dim lProjDist As Double = fLine.getProjectionComponentOf(_startWorld + _renderer.Model2DToWorld(v1))
             Dim lIndex As Integer = _ringEntity.Ring.Slot.Decks.IndexOf(_selectedSlotDeck)
             If CurrentAction = ActionType.DraggingSlotDeckCollar Then
-                yha(lProjDist, fLine, lIndex)
+                SetSlotDeckCollar(lProjDist, fLine, lIndex)
             Else
-                yhb(lProjDist, fLine, lIndex)
+                SetSlotDeckToe(lProjDist, fLine, lIndex)
             End If
             ' The decks are reloaded first, so the charge update and the slot re-priming see
             ' the new deck bounds.
@@ -334,16 +334,16 @@ Partial Public Class HoleLayoutControl
             Refresh()
             Exit Sub
         ElseIf CurrentAction = ActionType.DraggingSlotCollar OrElse CurrentAction = ActionType.DraggingSlotToe Then
-            If ydq Then Exit Sub
-            ydq = True
+            If _dragStepPending Then Exit Sub
+            _dragStepPending = True
             ' Ctrl only changes the behaviour when dragging the slot toe. A collar drag with
             ' Ctrl takes the normal path.
             If ModifierKeys = Keys.Control AndAlso CurrentAction = ActionType.DraggingSlotToe Then
                 Cursor = Cursors.Cross
-                yhc(CurrentAction, e.Location)
+                DragSlotToeToLength(CurrentAction, e.Location)
             Else
                 Cursor = Cursors.SizeAll
-                yhd(CurrentAction, e.Location)
+                DragSlot(CurrentAction, e.Location)
             End If
             Refresh()
             Exit Sub
@@ -357,7 +357,7 @@ Partial Public Class HoleLayoutControl
                 End If
                 _ringEntity.EditState = RingEntity.EditStates.Unedited
             End If
-            yhe(CurrentAction, e.Location)
+            DragDrillRange(CurrentAction, e.Location)
             Refresh()
             Exit Sub
         ElseIf CurrentAction = ActionType.DraggingDrillDirection Then

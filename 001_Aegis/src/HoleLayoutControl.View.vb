@@ -132,7 +132,7 @@ Partial Public Class HoleLayoutControl
         MyBase.OnMouseUp(e)
         Dim dragged As Boolean = CurrentAction <> ActionType.None AndAlso _mouseDown
         CurrentAction = ActionType.None
-        ydq = False
+        _dragStepPending = False
         _originalViewport = Nothing
         If dragged Then
             showMouseAnnotation(String.Empty)
