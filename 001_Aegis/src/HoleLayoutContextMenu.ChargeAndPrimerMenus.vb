@@ -39,7 +39,7 @@ Partial Public Class HoleLayoutContextMenu
       addCharge = New ContextMenuItem(menuBar, My.Resources.UI_Strings.str_Add_Charge) With {
         .GroupName = cMenuGroupNameHole,
         .Image = My.Resources.charge_new_16x16}
-      AddHandler addCharge.Click, AddressOf yaf
+      AddHandler addCharge.Click, AddressOf OnAddCharge
       target.SubItems.Add(addCharge)
 
     Else
@@ -59,7 +59,7 @@ Partial Public Class HoleLayoutContextMenu
         addCharge = New ContextMenuItem(menuBar, My.Resources.UI_Strings.str_Add_Charge) With {
           .GroupName = cMenuGroupNameHole,
           .Image = My.Resources.charge_new_16x16}
-        AddHandler addCharge.Click, AddressOf yaf
+        AddHandler addCharge.Click, AddressOf OnAddCharge
         target.SubItems.Add(addCharge)
       End If
 
@@ -196,7 +196,7 @@ Partial Public Class HoleLayoutContextMenu
 
       Dim explosiveItem As New ContextMenuItem(menuBar, choice.DisplayName) With {
         .Tag = choice}
-      AddHandler explosiveItem.Click, AddressOf yaa
+      AddHandler explosiveItem.Click, AddressOf OnSetExplosive
       item.SubItems.Add(explosiveItem)
 
       ' try to check the explosive of the charge
@@ -233,7 +233,7 @@ Partial Public Class HoleLayoutContextMenu
 
       Dim explosiveItem As New ContextMenuItem(menuBar, choice.DisplayName) With {
         .Tag = choice}
-      AddHandler explosiveItem.Click, AddressOf xzz
+      AddHandler explosiveItem.Click, AddressOf OnSetHoleExplosive
       item.SubItems.Add(explosiveItem)
 
       ' try to check the explosive loaded in the hole

@@ -7,8 +7,8 @@ Imports CalteNor.Components
 
 Partial Public Class HoleLayoutContextMenu
     Inherits ButtonItem
-    Private xwt As RingEntity
-    Private xxb As GlobalSettings
+    Private menuRingEntity As RingEntity
+    Private menuGlobalSettings As GlobalSettings
     Private xxc As ContextMenuItem
     Private xxd As ContextMenuItem
     Private xxe As ButtonItem
@@ -28,8 +28,8 @@ Partial Public Class HoleLayoutContextMenu
     Private xxs As ContextMenuItem
     Private xxt As ContextMenuItem
     Private xxu As ContextMenuItem
-    Private xxv As ContextMenuItem
-    Private xxw As ContextMenuItem
+    Private deleteHoleItem As ContextMenuItem
+    Private holeDiameterItem As ContextMenuItem
     Private xxx As ContextMenuItem
     Private xxy As ContextMenuItem
     Private xxz As ContextMenuItem
@@ -39,13 +39,13 @@ Partial Public Class HoleLayoutContextMenu
     Private xyd As ContextMenuItem
     Private xye As ContextMenuItem
     Private xyf As ContextMenuItem
-    Private xyg As ContextMenuItem
-    Private xyh As ContextMenuItem
-    Private xyi As ContextMenuItem
-    Private xyj As ContextMenuItem
-    Private xyk As ContextMenuItem
+    Private ignoreContactItem As ContextMenuItem
+    Private extendToBreakthroughItem As ContextMenuItem
+    Private moreParametersItem As ContextMenuItem
+    Private drillingParametersItem As ContextMenuItem
+    Private breakthroughItem As ContextMenuItem
     Private xyl As ContextMenuItem
-    Private xym As ContextMenuItem
+    Private loadingParametersItem As ContextMenuItem
     Private xyn As ContextMenuItem
 
     Public Event ExtendContractHoles As ExtendContractHolesEventHandler
@@ -66,19 +66,19 @@ Partial Public Class HoleLayoutContextMenu
 
     Public Event SlotExploded As SlotExplodedEventHandler
 
-    Private Shared xzh As HoleLayoutContextMenu
-    Private Shared xzi As SlotGalleryBuilder2
+    Private Shared s_lastGalleryMenu As HoleLayoutContextMenu
+    Private Shared s_slotGalleryBuilder As SlotGalleryBuilder2
 
     Private Sub InitSlotGallery()
         ' Without a ring set, scenario and project the gallery is not set up and the shared
         ' fields keep their previous values.
-        If xwt?.RingSet Is Nothing OrElse xwt.RingSet.Scenario Is Nothing OrElse xwt.RingSet.Scenario.Project Is Nothing Then
+        If menuRingEntity?.RingSet Is Nothing OrElse menuRingEntity.RingSet.Scenario Is Nothing OrElse menuRingEntity.RingSet.Scenario.Project Is Nothing Then
             Exit Sub
         End If
         ' The builder is created once and shared by all instances.
-        If xzi Is Nothing Then xzi = SlotGalleryBuilder2.GetInstance()
+        If s_slotGalleryBuilder Is Nothing Then s_slotGalleryBuilder = SlotGalleryBuilder2.GetInstance()
         ' The shared reference points to whichever menu called this last.
-        xzh = Me
+        s_lastGalleryMenu = Me
     End Sub
 
     ''' <summary>
@@ -98,27 +98,27 @@ Partial Public Class HoleLayoutContextMenu
                                         xxd,
                                         xxu,
                                         xxr,
-                                        xxw,
+                                        holeDiameterItem,
                                         xxt,
                                         xxf,
                                         xxh,
                                         xxi,
-                                        xxv,
+                                        deleteHoleItem,
                                         xxk,
                                         xxo,
                                         xxy,
                                         xxx,
-                                        xyh,
+                                        extendToBreakthroughItem,
                                         xyn,
                                         xxg,
                                         xxj,
-                                        xyk,
-                                        xyj,
-                                        xym,
-                                        xyg,
+                                        breakthroughItem,
+                                        drillingParametersItem,
+                                        loadingParametersItem,
+                                        ignoreContactItem,
                                         xyl,
                                         xye,
-                                        xyi,
+                                        moreParametersItem,
                                         xyc,
                                         xxc,
                                         xxl,
@@ -139,13 +139,13 @@ Partial Public Class HoleLayoutContextMenu
                 Dim img As Bitmap = If(b?.Image Is Nothing, Nothing, TryCast(b.Image, Bitmap))
                 ' The icon style follows read-only mode, not Value; with no settings object,
                 ' items get the read-only style.
-                If b IsNot Nothing Then b.Image = BitmapExtensions.GetMenuImage(img, xxb IsNot Nothing AndAlso Not xxb.ReadOnlyMode)
+                If b IsNot Nothing Then b.Image = BitmapExtensions.GetMenuImage(img, menuGlobalSettings IsNot Nothing AndAlso Not menuGlobalSettings.ReadOnlyMode)
             Next
 
             ' xyf overrides the loop result: with editing allowed it is enabled whenever the
             ' pivoting region is manual, even if it was disabled before.
             If Value Then
-                If xyf IsNot Nothing Then xyf.Enabled = xwt.PivotingRegionIsManual
+                If xyf IsNot Nothing Then xyf.Enabled = menuRingEntity.PivotingRegionIsManual
             Else
                 If xyf IsNot Nothing Then xyf.Enabled = False
             End If

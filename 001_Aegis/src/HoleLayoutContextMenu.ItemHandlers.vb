@@ -46,7 +46,7 @@ Partial Public Class HoleLayoutContextMenu
     End Sub
 
     Private Sub OnSelectPrimingPoint(ByVal sender As Object, ByVal e As EventArgs)
-        Dim primer As PrimingPoint = yai(sender)
+        Dim primer As PrimingPoint = PrimingPointOfItem(sender)
 
         ' Selection is refused for the only primer of a charge in a blast; the message states such
         ' a charge needs at least one priming point.
@@ -60,7 +60,7 @@ Partial Public Class HoleLayoutContextMenu
 
     Private Sub OnDeletePrimingPoint(ByVal sender As Object, ByVal e As EventArgs)
 
-        Dim primer As PrimingPoint = yai(sender)
+        Dim primer As PrimingPoint = PrimingPointOfItem(sender)
 
         primer.Charge.primingPoints.Remove(primer)
         m_ring.PrimersManuallyChanged()
@@ -69,7 +69,7 @@ Partial Public Class HoleLayoutContextMenu
 
     Private Sub OnEditPrimingPointDelay(ByVal sender As Object, ByVal e As EventArgs)
 
-        Dim primers As List(Of PrimingPoint) = yaj(sender)
+        Dim primers As List(Of PrimingPoint) = PrimingPointsOfItem(sender)
         Dim settings As GlobalSettings = m_ring.RingSet.Scenario.Project.GlobalSettings
         ' A Nothing or empty list, or settings without Actions, makes this a no-op.
         If primers Is Nothing Then
@@ -86,7 +86,7 @@ Partial Public Class HoleLayoutContextMenu
 
     Private Sub OnEditPrimingPointDelayNumber(ByVal sender As Object, ByVal e As EventArgs)
 
-        Dim primers As List(Of PrimingPoint) = yaj(sender)
+        Dim primers As List(Of PrimingPoint) = PrimingPointsOfItem(sender)
         Dim settings As GlobalSettings = m_ring.RingSet.Scenario.Project.GlobalSettings
         ' Same guards as the delay editor: no primers or no settings actions means nothing
         ' happens.
@@ -149,7 +149,7 @@ Partial Public Class HoleLayoutContextMenu
         ' Update the selected hole
         Dim hole As Hole = m_ring.SelectedHole
         If hole IsNot Nothing Then
-            hole.Breakthrough = Not xyk.Checked
+            hole.Breakthrough = Not breakthroughItem.Checked
         End If
         ' In charge or primer editing, the flag is set but the hole is not reported as changed.
         If m_ring.EditState <> RingEntity.EditStates.Charges AndAlso m_ring.EditState <> RingEntity.EditStates.Primers Then
@@ -181,7 +181,7 @@ Partial Public Class HoleLayoutContextMenu
             hole.DrillingParameters = m_ring.DrillingParameters.Clone
         End If
         ' The menu item's Checked state shows the current value, so the click stores its opposite.
-        hole.DrillingParameters.IgnoreContacts = Not xyg.Checked
+        hole.DrillingParameters.IgnoreContacts = Not ignoreContactItem.Checked
 
         If m_ring IsNot Nothing Then
             m_ring.ReDrillSelectedHole()
@@ -203,7 +203,7 @@ Partial Public Class HoleLayoutContextMenu
         If hole.DrillingParameters Is Nothing Then
             hole.DrillingParameters = m_ring.DrillingParameters.Clone
         End If
-        hole.DrillingParameters.ExtendToBreakthrough = Not xyh.Checked
+        hole.DrillingParameters.ExtendToBreakthrough = Not extendToBreakthroughItem.Checked
 
         If m_ring IsNot Nothing Then
             m_ring.ReDrillSelectedHole()

@@ -312,7 +312,7 @@ Partial Public Class HoleLayoutContextMenu
         'Select Slot
         If Not disabled Then
             Dim selectSlotPattern As New ContextMenuItem(_holeContextMenu, My.Resources.UI_Strings.str_Select_Slot) With {.GroupName = k.agb.awqd(27516), .Image = My.Resources.slot_pattern_16x16}
-            AddHandler selectSlotPattern.Click, AddressOf Me.yak
+            AddHandler selectSlotPattern.Click, AddressOf Me.OnSelectSlot
             item.SubItems.Add(selectSlotPattern)
         End If
 
@@ -321,7 +321,7 @@ Partial Public Class HoleLayoutContextMenu
             removeSlot = New ContextMenuItem(_holeContextMenu, My.Resources.UI_Strings.str_Remove_Slot) With {
                 .GroupName = k.agb.awqd(27516), .Image = My.Resources.slot_pattern_remove_16x16
                 }
-            AddHandler removeSlot.Click, AddressOf Me.yal
+            AddHandler removeSlot.Click, AddressOf Me.OnDeleteSlot
             item.SubItems.AddRange({removeSlot})
         End If
         'Slot Explode 
@@ -344,7 +344,7 @@ Partial Public Class HoleLayoutContextMenu
                 ContextMenuItem(_holeContextMenu, My.Resources.UI_Strings.str_Select_Slot_Deck) With
                 {.GroupName = k.agb.awqd(47032),
                  .Image = My.Resources.slot_deck_16x16}
-            AddSlotDeck(submenuItem, AddressOf Me.yan)
+            AddSlotDeck(submenuItem, AddressOf Me.OnSelectSlotDeck)
             item.SubItems.Add(submenuItem)
         End If
 
@@ -365,7 +365,7 @@ Partial Public Class HoleLayoutContextMenu
         splitDeckSlotMenu = New _
                     ContextMenuItem(_holeContextMenu, My.Resources.UI_Strings.str_Split_Slot_Deck) _
                     With {.GroupName = k.agb.awqd(47032), .Image = My.Resources.split_charge_16x16}
-        AddSlotDeck(splitDeckSlotMenu, AddressOf Me.yao)
+        AddSlotDeck(splitDeckSlotMenu, AddressOf Me.OnSplitSlotDeck)
 
         item.SubItems.AddRange({deleteDeckSlotMenu, splitDeckSlotMenu})
 
@@ -406,7 +406,7 @@ Partial Public Class HoleLayoutContextMenu
         'Add Point 
         addPrimingPointMenu = New ContextMenuItem(_holeContextMenu, My.Resources.UI_Strings.str_Add_Priming_Point) With {
             .GroupName = k.agb.awqd(28292)}
-        AddCharges(addPrimingPointMenu, AddressOf Me.yae)
+        AddCharges(addPrimingPointMenu, AddressOf Me.OnAddPrimingPoint)
 
         ' The null-conditional chain yields Nothing when the charge, ring, ring set or scenario is
         ' missing. It does not throw.

@@ -119,7 +119,7 @@ Partial Public Class HoleLayoutContextMenu
     Public Sub New(ByVal ringEntity As RingEntity, ByVal hole As Hole, ByVal point As Point3, ByVal selected As Boolean, ByVal allowEdit As Boolean)
         SetContext(ringEntity, point, Nothing, ContextKind.Hole)
         SetHole(hole)
-        yab(Me, selected)
+        AddHoleItems(Me, selected)
         setCharges(Me, False)
         Me.AllowEdit = allowEdit
     End Sub
@@ -130,7 +130,7 @@ Partial Public Class HoleLayoutContextMenu
         SetHole(charge?.Hole)
         m_charge = charge
         _charge = charge
-        xwv = charge
+        clickedCharge = charge
         selectedCharge = charge
         setCharges(Me, selected)
         addPrimingPointCommand(Me, False)
@@ -143,7 +143,7 @@ Partial Public Class HoleLayoutContextMenu
         SetHole(primingPoint?.Charge?.Hole)
         m_charge = primingPoint?.Charge
         _charge = primingPoint?.Charge
-        xwv = primingPoint?.Charge
+        clickedCharge = primingPoint?.Charge
         selectedCharge = primingPoint?.Charge
         m_priminingPoint = primingPoint
         _primingPoint = primingPoint
@@ -156,20 +156,20 @@ Partial Public Class HoleLayoutContextMenu
     Private Sub SetContext(ByVal ringEntity As RingEntity, ByVal point As Point3, ByVal bar As ContextMenuBar, ByVal kind As ContextKind)
         m_ringEntity = ringEntity
         _ringEntity = ringEntity
-        xwt = ringEntity
+        menuRingEntity = ringEntity
         entity = ringEntity
         m_ring = ringEntity
         m_point = point
         _point3 = point
-        xwx = point
+        clickedPoint = point
         m_selectedPoint = point
         contextPoint = point
         m_cbrControl = bar
         _holeContextMenu = bar
-        xws = bar
+        itemsMenuBar = bar
         menuBar = bar
         m_GlobalSettings = ringEntity?.RingSet?.Scenario?.Project?.GlobalSettings
-        xxb = m_GlobalSettings
+        menuGlobalSettings = m_GlobalSettings
         menuKind = kind
         m_slot = ringEntity?.Ring?.Slot
         _slot = m_slot
@@ -179,14 +179,14 @@ Partial Public Class HoleLayoutContextMenu
     Private Sub SetHole(ByVal hole As Hole)
         m_hole = hole
         _hole = hole
-        xww = hole
+        clickedHole = hole
         selectedHole = hole
         m_selectedHole = hole
     End Sub
 
     ''' <summary>The ring's own commands: new and copied holes, several holes or charges at once, the ring's neighbours, drilling range and iso-surface.</summary>
     Private Sub AddRingItems()
-        _InsertHolesItem = RingItem(My.Resources.UI_Strings.str_Add_Hole, AddressOf yag)
+        _InsertHolesItem = RingItem(My.Resources.UI_Strings.str_Add_Hole, AddressOf OnNewHole)
         _CopyHolesItem = RingItem(My.Resources.UI_Strings.str_Copy, AddressOf HandleCopyHoles)
         _CrpHolesItem = RingItem(My.Resources.UI_Strings.str_Extend_Contract_Holes, AddressOf OnExtendContractHoles)
         _DeleteHolesItem = RingItem(My.Resources.UI_Strings.str_Delete_Multiple_Holes, AddressOf OnDeleteMultipleHoles)
@@ -196,7 +196,7 @@ Partial Public Class HoleLayoutContextMenu
         _DeleteRingItem = RingItem(My.Resources.UI_Strings.str_Delete_Ring, AddressOf OnDeleteRing)
         _SwapRingItem = RingItem(My.Resources.UI_Strings.str_Flip_Ring, AddressOf OnFlipRing)
         _MoveRingsItem = RingItem(My.Resources.UI_Strings.str_Move_Rings, AddressOf MoveExistingRings)
-        _ReDrillRingItem = RingItem(My.Resources.UI_Strings.str_Re_Drill, AddressOf yam)
+        _ReDrillRingItem = RingItem(My.Resources.UI_Strings.str_Re_Drill, AddressOf OnReDrillRing)
         _RingToolSettingsItem = RingItem(My.Resources.UI_Strings.str_Collar_Spacing, AddressOf OnSetColDrive)
         _DesignSurfaceItem = RingItem(My.Resources.UI_Strings.str_Manual_Drilling_Range, AddressOf OnSetDrillRegion)
         _DesignSurfaceItem.Checked = m_ringEntity IsNot Nothing AndAlso m_ringEntity.PivotingRegionIsManual
