@@ -60,24 +60,24 @@ Partial Class DoubleLogChartControl
     ''' False is the field's initial value and matches the DefaultValue attribute, so the legends
     ''' start white.
     ''' </summary>
-    Private vtq As Boolean
+    Private m_LegendsTransparent As Boolean
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     <DefaultValue(False)>
     Public Property LegendsTransparent() As Boolean
 
         Get
-            Return vtq
+            Return m_LegendsTransparent
         End Get
 
         Set(ByVal Value As Boolean)
 
             ' Returning early on an unchanged value avoids restyling the legends and raising a
             ' redundant change notification.
-            If Value = vtq Then
+            If Value = m_LegendsTransparent Then
                 Return
             End If
 
-            vtq = Value
+            m_LegendsTransparent = Value
 
             ' Only legends that exist at this moment are restyled. The interlaced row colour is
             ' set together with the background so that alternate rows do not show through a
@@ -97,20 +97,20 @@ Partial Class DoubleLogChartControl
 
     End Property
 
-    Private vtr As System.Drawing.Color
+    Private m_DataPointColor As System.Drawing.Color
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property DataPointColor() As System.Drawing.Color
 
         Get
-            Return vtr
+            Return m_DataPointColor
         End Get
 
         Set(ByVal Value As System.Drawing.Color)
 
             ' An unchanged colour causes no redraw and no notification.
-            If vtr = Value Then Exit Property
+            If m_DataPointColor = Value Then Exit Property
 
-            vtr = Value
+            m_DataPointColor = Value
             ' The plot is redrawn before listeners are notified, so they see the new colour
             ' already applied.
             UpdatePlot()
@@ -119,57 +119,57 @@ Partial Class DoubleLogChartControl
 
     End Property
 
-    Private vts As System.Drawing.Color
+    Private m_ExcludedDataPointColor As System.Drawing.Color
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property ExcludedDataPointColor() As System.Drawing.Color
 
         Get
-            Return vts
+            Return m_ExcludedDataPointColor
         End Get
 
         Set(ByVal Value As System.Drawing.Color)
 
-            If vts = Value Then Exit Property
+            If m_ExcludedDataPointColor = Value Then Exit Property
 
-            vts = Value
+            m_ExcludedDataPointColor = Value
             UpdatePlot()
             NotifyPropertyChanged(NameOf(ExcludedDataPointColor))
         End Set
 
     End Property
 
-    Private vtt As System.Drawing.Color
+    Private m_SelectedPointColor As System.Drawing.Color
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property SelectedPointColor() As System.Drawing.Color
 
         Get
-            Return vtt
+            Return m_SelectedPointColor
         End Get
 
         Set(ByVal Value As System.Drawing.Color)
 
-            If vtt = Value Then Exit Property
+            If m_SelectedPointColor = Value Then Exit Property
 
-            vtt = Value
+            m_SelectedPointColor = Value
             UpdatePlot()
             NotifyPropertyChanged(NameOf(SelectedPointColor))
         End Set
 
     End Property
 
-    Private vtu As System.Drawing.Color
+    Private m_OriginalReflectionPointSeriesColor As System.Drawing.Color
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property OriginalReflectionPointSeriesColor() As System.Drawing.Color
 
         Get
-            Return vtu
+            Return m_OriginalReflectionPointSeriesColor
         End Get
 
         Set(ByVal Value As System.Drawing.Color)
 
-            If vtu = Value Then Exit Property
+            If m_OriginalReflectionPointSeriesColor = Value Then Exit Property
 
-            vtu = Value
+            m_OriginalReflectionPointSeriesColor = Value
             UpdatePlot()
             NotifyPropertyChanged(NameOf(OriginalReflectionPointSeriesColor))
         End Set
@@ -177,34 +177,34 @@ Partial Class DoubleLogChartControl
     End Property
 
 
-    Private vtv As LineStyle2
+    Private m_LineStyleFitSeries As LineStyle2
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property LineStyleFitSeries() As LineStyle2
         Get
-            If vtv Is Nothing Then
+            If m_LineStyleFitSeries Is Nothing Then
                 ' The first read takes the style the series already has. No change handler is
                 ' attached here, so edits to a style obtained only through this getter do not
                 ' repaint the series until it is passed back through the setter.
-                vtv = GetLineStyleForSeries(FitSeries)
+                m_LineStyleFitSeries = GetLineStyleForSeries(FitSeries)
             End If
-            Return vtv
+            Return m_LineStyleFitSeries
         End Get
         Set(ByVal Value As LineStyle2)
             ' A Nothing style is ignored, so the current style and its subscription stay in place.
             If Value Is Nothing Then Exit Property
             Select Case True
-                Case vtv Is Nothing
-                    vtv = Value
+                Case m_LineStyleFitSeries Is Nothing
+                    m_LineStyleFitSeries = Value
                 Case Else
                     ' The old style is unsubscribed before it is replaced, so its later edits no
                     ' longer touch this series. If the same instance is assigned again, removing
                     ' and re-adding still leaves exactly one subscription.
-                    RemoveHandler vtv.PropertyChanged, AddressOf fitSeriesLineStyleChangedHandler
-                    vtv = Value
+                    RemoveHandler m_LineStyleFitSeries.PropertyChanged, AddressOf fitSeriesLineStyleChangedHandler
+                    m_LineStyleFitSeries = Value
             End Select
 
-            AddHandler vtv.PropertyChanged, AddressOf fitSeriesLineStyleChangedHandler
-            SetLineProperty(FitSeries, vtv)
+            AddHandler m_LineStyleFitSeries.PropertyChanged, AddressOf fitSeriesLineStyleChangedHandler
+            SetLineProperty(FitSeries, m_LineStyleFitSeries)
             NotifyPropertyChanged(NameOf(LineStyleFitSeries))
         End Set
     End Property
@@ -214,238 +214,238 @@ Partial Class DoubleLogChartControl
     ''' </summary>
     Public Sub fitSeriesLineStyleChangedHandler(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
         NotifyPropertyChanged(NameOf(LineStyleFitSeries))
-        SetLineProperty(FitSeries, vtv)
+        SetLineProperty(FitSeries, m_LineStyleFitSeries)
     End Sub
 
-    Private vtw As LineStyle2
+    Private m_LineStylePredictedFitSeries As LineStyle2
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property LineStylePredictedFitSeries() As LineStyle2
         Get
-            If vtw Is Nothing Then
-                vtw = GetLineStyleForSeries(PredictedFitSeries)
+            If m_LineStylePredictedFitSeries Is Nothing Then
+                m_LineStylePredictedFitSeries = GetLineStyleForSeries(PredictedFitSeries)
             End If
-            Return vtw
+            Return m_LineStylePredictedFitSeries
         End Get
         Set(ByVal Value As LineStyle2)
             If Value Is Nothing Then Exit Property
             Select Case True
-                Case vtw Is Nothing
-                    vtw = Value
+                Case m_LineStylePredictedFitSeries Is Nothing
+                    m_LineStylePredictedFitSeries = Value
                 Case Else
-                    RemoveHandler vtw.PropertyChanged, AddressOf predictedFitSeriesLineStyleChangedHandler
-                    vtw = Value
+                    RemoveHandler m_LineStylePredictedFitSeries.PropertyChanged, AddressOf predictedFitSeriesLineStyleChangedHandler
+                    m_LineStylePredictedFitSeries = Value
             End Select
 
             ' One style drives both the predicted fit and the predicted reflected fit, so the two
             ' curves always look alike.
-            AddHandler vtw.PropertyChanged, AddressOf predictedFitSeriesLineStyleChangedHandler
-            SetLineProperty(PredictedFitSeries, vtw)
-            SetLineProperty(PredictedReflectedFitSeries, vtw)
+            AddHandler m_LineStylePredictedFitSeries.PropertyChanged, AddressOf predictedFitSeriesLineStyleChangedHandler
+            SetLineProperty(PredictedFitSeries, m_LineStylePredictedFitSeries)
+            SetLineProperty(PredictedReflectedFitSeries, m_LineStylePredictedFitSeries)
             NotifyPropertyChanged(NameOf(LineStylePredictedFitSeries))
         End Set
     End Property
     Public Sub predictedFitSeriesLineStyleChangedHandler(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
         NotifyPropertyChanged(NameOf(LineStylePredictedFitSeries))
-        SetLineProperty(PredictedFitSeries, vtw)
-        SetLineProperty(PredictedReflectedFitSeries, vtw)
+        SetLineProperty(PredictedFitSeries, m_LineStylePredictedFitSeries)
+        SetLineProperty(PredictedReflectedFitSeries, m_LineStylePredictedFitSeries)
     End Sub
 
-    Private vtx As LineStyle2
+    Private m_LineStyleAltFitSeries As LineStyle2
   <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
   Public Property LineStyleAltFitSeries() As LineStyle2
     Get
-      If vtx Is Nothing Then
-        vtx = GetLineStyleForSeries(AltFitSeries)
+      If m_LineStyleAltFitSeries Is Nothing Then
+        m_LineStyleAltFitSeries = GetLineStyleForSeries(AltFitSeries)
       End If
-      Return vtx
+      Return m_LineStyleAltFitSeries
     End Get
     Set(ByVal Value As LineStyle2)
       If Value Is Nothing Then Exit Property
       Select Case True
-        Case vtx Is Nothing
+        Case m_LineStyleAltFitSeries Is Nothing
         Case Else
-          RemoveHandler vtx.PropertyChanged, AddressOf AltFitSeriesLineStyleChangedHandler
+          RemoveHandler m_LineStyleAltFitSeries.PropertyChanged, AddressOf AltFitSeriesLineStyleChangedHandler
       End Select
-      vtx = Value
-      AddHandler vtx.PropertyChanged, AddressOf AltFitSeriesLineStyleChangedHandler
-      SetLineProperty(AltFitSeries, vtx)
+      m_LineStyleAltFitSeries = Value
+      AddHandler m_LineStyleAltFitSeries.PropertyChanged, AddressOf AltFitSeriesLineStyleChangedHandler
+      SetLineProperty(AltFitSeries, m_LineStyleAltFitSeries)
       NotifyPropertyChanged(NameOf(LineStyleAltFitSeries))
     End Set
   End Property
 
   Public Sub AltFitSeriesLineStyleChangedHandler(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
     NotifyPropertyChanged(NameOf(LineStyleAltFitSeries))
-    SetLineProperty(AltFitSeries, vtx)
+    SetLineProperty(AltFitSeries, m_LineStyleAltFitSeries)
   End Sub
 
 
-    Private vty As LineStyle2
+    Private m_LineStyleReflectedFitSeries As LineStyle2
   <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
   Public Property LineStyleReflectedFitSeries() As LineStyle2
     Get
-      If vty Is Nothing Then
-        vty = GetLineStyleForSeries(ReflectedFitSeries)
+      If m_LineStyleReflectedFitSeries Is Nothing Then
+        m_LineStyleReflectedFitSeries = GetLineStyleForSeries(ReflectedFitSeries)
       End If
-      Return vty
+      Return m_LineStyleReflectedFitSeries
     End Get
     Set(ByVal Value As LineStyle2)
       If Value Is Nothing Then Exit Property
       Select Case True
-        Case vty Is Nothing
+        Case m_LineStyleReflectedFitSeries Is Nothing
         Case Else
-          RemoveHandler vty.PropertyChanged, AddressOf ReflectedFitSeriesLineStyleChangedHandler
+          RemoveHandler m_LineStyleReflectedFitSeries.PropertyChanged, AddressOf ReflectedFitSeriesLineStyleChangedHandler
       End Select
-      vty = Value
-      AddHandler vty.PropertyChanged, AddressOf ReflectedFitSeriesLineStyleChangedHandler
-      SetLineProperty(ReflectedFitSeries, vty)
+      m_LineStyleReflectedFitSeries = Value
+      AddHandler m_LineStyleReflectedFitSeries.PropertyChanged, AddressOf ReflectedFitSeriesLineStyleChangedHandler
+      SetLineProperty(ReflectedFitSeries, m_LineStyleReflectedFitSeries)
             ' The anti-reflected series gets a fresh copy of this style's colour and thickness but
             ' is always dotted, so it stays visibly different from the reflected curve. Because it
-            ' is a copy, edits to vty reach it only through the handler below, which builds a new
+            ' is a copy, edits to m_LineStyleReflectedFitSeries reach it only through the handler below, which builds a new
             ' copy on every change.
-            SetLineProperty(AntiReflectedFitSeries, New LineStyle2 With {.Color = vty.Color, .Thickness = vty.Thickness, .DashStyle = Drawing2D.DashStyle.Dot})
+            SetLineProperty(AntiReflectedFitSeries, New LineStyle2 With {.Color = m_LineStyleReflectedFitSeries.Color, .Thickness = m_LineStyleReflectedFitSeries.Thickness, .DashStyle = Drawing2D.DashStyle.Dot})
             NotifyPropertyChanged(NameOf(LineStyleReflectedFitSeries))
     End Set
   End Property
   Public Sub ReflectedFitSeriesLineStyleChangedHandler(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
         NotifyPropertyChanged(NameOf(LineStyleReflectedFitSeries))
         ' This rebuilds the dotted copy from the current colour and thickness, since the
-        ' anti-reflected series holds no link to vty.
-        SetLineProperty(AntiReflectedFitSeries, New LineStyle2 With {.Color = vty.Color, .Thickness = vty.Thickness, .DashStyle = Drawing2D.DashStyle.Dot})
-        SetLineProperty(ReflectedFitSeries, vty)
+        ' anti-reflected series holds no link to m_LineStyleReflectedFitSeries.
+        SetLineProperty(AntiReflectedFitSeries, New LineStyle2 With {.Color = m_LineStyleReflectedFitSeries.Color, .Thickness = m_LineStyleReflectedFitSeries.Thickness, .DashStyle = Drawing2D.DashStyle.Dot})
+        SetLineProperty(ReflectedFitSeries, m_LineStyleReflectedFitSeries)
   End Sub
 
-    Private vtz As LineStyle2
+    Private m_LineStyleAltReflectedFitSeries As LineStyle2
   <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
   Public Property LineStyleAltReflectedFitSeries() As LineStyle2
     Get
-      If vtz Is Nothing Then
-        vtz = GetLineStyleForSeries(AltReflectedFitSeries)
+      If m_LineStyleAltReflectedFitSeries Is Nothing Then
+        m_LineStyleAltReflectedFitSeries = GetLineStyleForSeries(AltReflectedFitSeries)
       End If
-      Return vtz
+      Return m_LineStyleAltReflectedFitSeries
     End Get
     Set(ByVal Value As LineStyle2)
       If Value Is Nothing Then Exit Property
       Select Case True
-        Case vtz Is Nothing
+        Case m_LineStyleAltReflectedFitSeries Is Nothing
         Case Else
-          RemoveHandler vtz.PropertyChanged, AddressOf AltReflectedFitSeriesLineStyleChangedHandler
+          RemoveHandler m_LineStyleAltReflectedFitSeries.PropertyChanged, AddressOf AltReflectedFitSeriesLineStyleChangedHandler
       End Select
-      vtz = Value
-      AddHandler vtz.PropertyChanged, AddressOf AltReflectedFitSeriesLineStyleChangedHandler
-      SetLineProperty(AltReflectedFitSeries, vtz)
+      m_LineStyleAltReflectedFitSeries = Value
+      AddHandler m_LineStyleAltReflectedFitSeries.PropertyChanged, AddressOf AltReflectedFitSeriesLineStyleChangedHandler
+      SetLineProperty(AltReflectedFitSeries, m_LineStyleAltReflectedFitSeries)
             ' The alt reflected and anti alt reflected series share the same style object and
             ' always change together, unlike the dotted reflected pair.
-            SetLineProperty(AntiAltReflectedFitSeries, vtz)
+            SetLineProperty(AntiAltReflectedFitSeries, m_LineStyleAltReflectedFitSeries)
             NotifyPropertyChanged(NameOf(LineStyleAltReflectedFitSeries))
     End Set
   End Property
   Public Sub AltReflectedFitSeriesLineStyleChangedHandler(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
     NotifyPropertyChanged(NameOf(LineStyleAltReflectedFitSeries))
-    SetLineProperty(AltReflectedFitSeries, vtz)
-    SetLineProperty(AntiAltReflectedFitSeries, vtz)
+    SetLineProperty(AltReflectedFitSeries, m_LineStyleAltReflectedFitSeries)
+    SetLineProperty(AntiAltReflectedFitSeries, m_LineStyleAltReflectedFitSeries)
   End Sub
 
 
-  Private vua As LineStyle2
+  Private m_LineStyleDCSSeries As LineStyle2
   <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
   Public Property LineStyleDCSSeries() As LineStyle2
     Get
-      If vua Is Nothing Then
-        vua = GetLineStyleForSeries(NamedSeries1)
+      If m_LineStyleDCSSeries Is Nothing Then
+        m_LineStyleDCSSeries = GetLineStyleForSeries(NamedSeries1)
       End If
-      Return vua
+      Return m_LineStyleDCSSeries
     End Get
     Set(ByVal Value As LineStyle2)
       If Value Is Nothing Then Exit Property
       Select Case True
-        Case vua Is Nothing
+        Case m_LineStyleDCSSeries Is Nothing
         Case Else
-          RemoveHandler vua.PropertyChanged, AddressOf DCSSeriesLineStyleChangedHandler
+          RemoveHandler m_LineStyleDCSSeries.PropertyChanged, AddressOf DCSSeriesLineStyleChangedHandler
       End Select
-      vua = Value
-      AddHandler vua.PropertyChanged, AddressOf DCSSeriesLineStyleChangedHandler
-      SetLineProperty(NamedSeries1, vua)
+      m_LineStyleDCSSeries = Value
+      AddHandler m_LineStyleDCSSeries.PropertyChanged, AddressOf DCSSeriesLineStyleChangedHandler
+      SetLineProperty(NamedSeries1, m_LineStyleDCSSeries)
       NotifyPropertyChanged(NameOf(LineStyleDCSSeries))
     End Set
   End Property
   Public Sub DCSSeriesLineStyleChangedHandler(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
     NotifyPropertyChanged(NameOf(LineStyleDCSSeries))
-    SetLineProperty(NamedSeries1, vua)
+    SetLineProperty(NamedSeries1, m_LineStyleDCSSeries)
   End Sub
 
-    Private vub As LineStyle2
+    Private m_LineStyleSCSSeries As LineStyle2
   <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
   Public Property LineStyleSCSSeries() As LineStyle2
     Get
-      If vub Is Nothing Then
-        vub = GetLineStyleForSeries(NamedSeries2)
+      If m_LineStyleSCSSeries Is Nothing Then
+        m_LineStyleSCSSeries = GetLineStyleForSeries(NamedSeries2)
       End If
-      Return vub
+      Return m_LineStyleSCSSeries
     End Get
     Set(ByVal Value As LineStyle2)
       If Value Is Nothing Then Exit Property
       Select Case True
-        Case vub Is Nothing
+        Case m_LineStyleSCSSeries Is Nothing
         Case Else
-          RemoveHandler vub.PropertyChanged, AddressOf SCSSeriesLineStyleChangedHandler
+          RemoveHandler m_LineStyleSCSSeries.PropertyChanged, AddressOf SCSSeriesLineStyleChangedHandler
       End Select
-      vub = Value
-      AddHandler vub.PropertyChanged, AddressOf SCSSeriesLineStyleChangedHandler
-      SetLineProperty(NamedSeries2, vub)
+      m_LineStyleSCSSeries = Value
+      AddHandler m_LineStyleSCSSeries.PropertyChanged, AddressOf SCSSeriesLineStyleChangedHandler
+      SetLineProperty(NamedSeries2, m_LineStyleSCSSeries)
       NotifyPropertyChanged(NameOf(LineStyleSCSSeries))
     End Set
   End Property
   Public Sub SCSSeriesLineStyleChangedHandler(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
     NotifyPropertyChanged(NameOf(LineStyleSCSSeries))
-    SetLineProperty(NamedSeries2, vub)
+    SetLineProperty(NamedSeries2, m_LineStyleSCSSeries)
   End Sub
 
-    Private vuc As LineStyle2
+    Private m_LineStyleDTSSeries As LineStyle2
   <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
   Public Property LineStyleDTSSeries() As LineStyle2
     Get
-      If vuc Is Nothing Then
-        vuc = GetLineStyleForSeries(NamedSeries3)
+      If m_LineStyleDTSSeries Is Nothing Then
+        m_LineStyleDTSSeries = GetLineStyleForSeries(NamedSeries3)
       End If
-      Return vuc
+      Return m_LineStyleDTSSeries
     End Get
     Set(ByVal Value As LineStyle2)
       If Value Is Nothing Then Exit Property
       Select Case True
-        Case vuc Is Nothing
+        Case m_LineStyleDTSSeries Is Nothing
         Case Else
-          RemoveHandler vuc.PropertyChanged, AddressOf DTSSeriesLineStyleChangedHandler
+          RemoveHandler m_LineStyleDTSSeries.PropertyChanged, AddressOf DTSSeriesLineStyleChangedHandler
       End Select
-      vuc = Value
-      AddHandler vuc.PropertyChanged, AddressOf DTSSeriesLineStyleChangedHandler
-      SetLineProperty(NamedSeries3, vuc)
+      m_LineStyleDTSSeries = Value
+      AddHandler m_LineStyleDTSSeries.PropertyChanged, AddressOf DTSSeriesLineStyleChangedHandler
+      SetLineProperty(NamedSeries3, m_LineStyleDTSSeries)
       NotifyPropertyChanged(NameOf(LineStyleDTSSeries))
     End Set
   End Property
   Public Sub DTSSeriesLineStyleChangedHandler(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
     NotifyPropertyChanged(NameOf(LineStyleDTSSeries))
-    SetLineProperty(NamedSeries3, vuc)
+    SetLineProperty(NamedSeries3, m_LineStyleDTSSeries)
   End Sub
 
-  Private vud As LineStyle2
+  Private m_LineStyleSTSSeries As LineStyle2
   <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
   Public Property LineStyleSTSSeries() As LineStyle2
     Get
-      If vud Is Nothing Then
-        vud = GetLineStyleForSeries(STSSeries)
+      If m_LineStyleSTSSeries Is Nothing Then
+        m_LineStyleSTSSeries = GetLineStyleForSeries(STSSeries)
       End If
-      Return vud
+      Return m_LineStyleSTSSeries
     End Get
     Set(ByVal Value As LineStyle2)
       If Value Is Nothing Then Exit Property
       Select Case True
-        Case vud Is Nothing
+        Case m_LineStyleSTSSeries Is Nothing
         Case Else
-          RemoveHandler vud.PropertyChanged, AddressOf STSSeriesLineStyleChangedHandler
+          RemoveHandler m_LineStyleSTSSeries.PropertyChanged, AddressOf STSSeriesLineStyleChangedHandler
       End Select
-      vud = Value
-      AddHandler vud.PropertyChanged, AddressOf STSSeriesLineStyleChangedHandler
-      SetLineProperty(STSSeries, vud)
+      m_LineStyleSTSSeries = Value
+      AddHandler m_LineStyleSTSSeries.PropertyChanged, AddressOf STSSeriesLineStyleChangedHandler
+      SetLineProperty(STSSeries, m_LineStyleSTSSeries)
       NotifyPropertyChanged(NameOf(LineStyleSTSSeries))
     End Set
   End Property

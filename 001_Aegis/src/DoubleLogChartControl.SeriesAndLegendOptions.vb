@@ -18,25 +18,25 @@ Partial Public Class DoubleLogChartControl
     ''' These hold series names for NamedSeries1–3 and StsSeries. Being ReadOnly, they are fixed
     ''' once the control has been constructed.
     ''' </summary>
-    Private ReadOnly vsn As String
-    Private ReadOnly vso As String
-    Private ReadOnly vsp As String
-    Private ReadOnly vsq As String
+    Private ReadOnly m_DcsSeriesName As String
+    Private ReadOnly m_ScsSeriesName As String
+    Private ReadOnly m_DtsSeriesName As String
+    Private ReadOnly m_StsSeriesName As String
 
 #Region " Chart Series, Legends, etc "
 
 #Region " Style Properties Relevant to series "
-    Private vue As LineStyle2
-    Private vuf As LineStyle2
-    Private vug As LineStyle2
+    Private m_LineStyleFreeFaceSeries As LineStyle2
+    Private m_LineStyleTrialFreeFaceSeries As LineStyle2
+    Private m_LineStyleBoreholeWallSeries As LineStyle2
 
     ''' <summary>
-    ''' Same pattern as the other style handlers. This one redraws StsSeries from vud whatever the
+    ''' Same pattern as the other style handlers. This one redraws StsSeries from m_LineStyleSTSSeries whatever the
     ''' sender is.
     ''' </summary>
     Public Sub STSSeriesLineStyleChangedHandler(sender As Object, e As PropertyChangedEventArgs)
         NotifyPropertyChanged(k.agb.awqd(44964))
-        SetLineProperty(StsSeries, vud)
+        SetLineProperty(StsSeries, m_LineStyleSTSSeries)
     End Sub
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
@@ -46,28 +46,28 @@ Partial Public Class DoubleLogChartControl
             ' GetLineStyleDefaultOrThrow can throw, so reading this property before the series
             ' exists fails. No PropertyChanged handler is attached here; only the setter
             ' subscribes.
-            If vue Is Nothing Then
-                vue = GetLineStyleForSeries(FreeFaceSeries)
+            If m_LineStyleFreeFaceSeries Is Nothing Then
+                m_LineStyleFreeFaceSeries = GetLineStyleForSeries(FreeFaceSeries)
             End If
 
-            Return vue
+            Return m_LineStyleFreeFaceSeries
         End Get
         Set(value As LineStyle2)
             ' Assigning Nothing is ignored: the previous style and its subscription stay in place.
             If value IsNot Nothing Then
                 ' Unsubscribe from the old style first, so edits to a style that has been replaced
                 ' no longer redraw this series.
-                If vue IsNot Nothing Then
-                    RemoveHandler vue.PropertyChanged, AddressOf FreeFaceSeriesLineStyleChangedHandler
+                If m_LineStyleFreeFaceSeries IsNot Nothing Then
+                    RemoveHandler m_LineStyleFreeFaceSeries.PropertyChanged, AddressOf FreeFaceSeriesLineStyleChangedHandler
                 End If
 
-                vue = value
+                m_LineStyleFreeFaceSeries = value
                 ' Subscribe only after the field holds the new style, because the handler redraws
                 ' from the field, not from the sender.
-                AddHandler vue.PropertyChanged, AddressOf FreeFaceSeriesLineStyleChangedHandler
+                AddHandler m_LineStyleFreeFaceSeries.PropertyChanged, AddressOf FreeFaceSeriesLineStyleChangedHandler
 
-                SetLineProperty(FreeFaceSeries, vue)
-                SetLineProperty(FreeFaceSeries, vue)
+                SetLineProperty(FreeFaceSeries, m_LineStyleFreeFaceSeries)
+                SetLineProperty(FreeFaceSeries, m_LineStyleFreeFaceSeries)
 
                 ' The series is redrawn before PropertyChanged is raised, so listeners see the
                 ' chart already updated.
@@ -80,8 +80,8 @@ Partial Public Class DoubleLogChartControl
         ' In the handler the order is reversed: listeners are notified before the series is
         ' redrawn.
         NotifyPropertyChanged(k.agb.awqd(44968))
-        SetLineProperty(FreeFaceSeries, vue)
-        SetLineProperty(FreeFaceSeries, vue)
+        SetLineProperty(FreeFaceSeries, m_LineStyleFreeFaceSeries)
+        SetLineProperty(FreeFaceSeries, m_LineStyleFreeFaceSeries)
     End Sub
 
     ' Trial Free Face 
@@ -89,25 +89,25 @@ Partial Public Class DoubleLogChartControl
     Public Property LineStyleTrialFreeFaceSeries As LineStyle2
         Get
             ' Lazy default, as for the free-face style. This can throw if the series is missing.
-            If vuf Is Nothing Then
-                vuf = GetLineStyleForSeries(TrialFreeFaceSeries)
+            If m_LineStyleTrialFreeFaceSeries Is Nothing Then
+                m_LineStyleTrialFreeFaceSeries = GetLineStyleForSeries(TrialFreeFaceSeries)
             End If
 
-            Return vuf
+            Return m_LineStyleTrialFreeFaceSeries
         End Get
         Set(value As LineStyle2)
             If value IsNot Nothing Then
 
-                If vuf IsNot Nothing Then
-                    RemoveHandler vuf.PropertyChanged, AddressOf TrialFreeFaceSeriesLineStyleChangedHandler
+                If m_LineStyleTrialFreeFaceSeries IsNot Nothing Then
+                    RemoveHandler m_LineStyleTrialFreeFaceSeries.PropertyChanged, AddressOf TrialFreeFaceSeriesLineStyleChangedHandler
                 End If
 
-                vuf = value
+                m_LineStyleTrialFreeFaceSeries = value
 
-                AddHandler vuf.PropertyChanged, AddressOf TrialFreeFaceSeriesLineStyleChangedHandler
+                AddHandler m_LineStyleTrialFreeFaceSeries.PropertyChanged, AddressOf TrialFreeFaceSeriesLineStyleChangedHandler
 
-                SetLineProperty(TrialFreeFaceSeries, vuf)
-                SetLineProperty(TrialFreeFaceSeries, vuf)
+                SetLineProperty(TrialFreeFaceSeries, m_LineStyleTrialFreeFaceSeries)
+                SetLineProperty(TrialFreeFaceSeries, m_LineStyleTrialFreeFaceSeries)
 
                 NotifyPropertyChanged(k.agb.awqd(44972))
             End If
@@ -116,32 +116,32 @@ Partial Public Class DoubleLogChartControl
 
     Public Sub TrialFreeFaceSeriesLineStyleChangedHandler(sender As Object, e As PropertyChangedEventArgs)
         NotifyPropertyChanged(k.agb.awqd(44972))
-        SetLineProperty(TrialFreeFaceSeries, vuf)
-        SetLineProperty(TrialFreeFaceSeries, vuf)
+        SetLineProperty(TrialFreeFaceSeries, m_LineStyleTrialFreeFaceSeries)
+        SetLineProperty(TrialFreeFaceSeries, m_LineStyleTrialFreeFaceSeries)
     End Sub
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property LineStyleBoreholeWallSeries As LineStyle2
         Get
             ' Lazy default, as for the free-face style. This can throw if the series is missing.
-            If vug Is Nothing Then
-                vug = GetLineStyleForSeries(BoreholeWallSeries)
+            If m_LineStyleBoreholeWallSeries Is Nothing Then
+                m_LineStyleBoreholeWallSeries = GetLineStyleForSeries(BoreholeWallSeries)
             End If
 
-            Return vug
+            Return m_LineStyleBoreholeWallSeries
         End Get
         Set(value As LineStyle2)
             If value IsNot Nothing Then
 
-                If vug IsNot Nothing Then
-                    RemoveHandler vug.PropertyChanged, AddressOf BoreholeWallSeriesLineStyleChangedHandler
+                If m_LineStyleBoreholeWallSeries IsNot Nothing Then
+                    RemoveHandler m_LineStyleBoreholeWallSeries.PropertyChanged, AddressOf BoreholeWallSeriesLineStyleChangedHandler
                 End If
 
-                vug = value
-                AddHandler vug.PropertyChanged, AddressOf BoreholeWallSeriesLineStyleChangedHandler
+                m_LineStyleBoreholeWallSeries = value
+                AddHandler m_LineStyleBoreholeWallSeries.PropertyChanged, AddressOf BoreholeWallSeriesLineStyleChangedHandler
 
-                SetLineProperty(BoreholeWallSeries, vug)
-                SetLineProperty(BoreholeWallSeries, vug)
+                SetLineProperty(BoreholeWallSeries, m_LineStyleBoreholeWallSeries)
+                SetLineProperty(BoreholeWallSeries, m_LineStyleBoreholeWallSeries)
                 NotifyPropertyChanged(k.agb.awqd(44976))
             End If
         End Set
@@ -149,25 +149,25 @@ Partial Public Class DoubleLogChartControl
 
     Public Sub BoreholeWallSeriesLineStyleChangedHandler(sender As Object, e As PropertyChangedEventArgs)
         NotifyPropertyChanged(k.agb.awqd(44976))
-        SetLineProperty(BoreholeWallSeries, vug)
-        SetLineProperty(BoreholeWallSeries, vug)
+        SetLineProperty(BoreholeWallSeries, m_LineStyleBoreholeWallSeries)
+        SetLineProperty(BoreholeWallSeries, m_LineStyleBoreholeWallSeries)
     End Sub
 #End Region
 
 #Region " Axis "
-    Private vuh As Boolean
+    Private m_UseAxisCommaFormatting As Boolean
     ''' <summary>
-    ''' DefaultValue only guides the designer and does not initialise vuh. Hidden serialization
+    ''' DefaultValue only guides the designer and does not initialise m_UseAxisCommaFormatting. Hidden serialization
     ''' means the designer never writes this value, so it must be set at run time.
     ''' </summary>
     <Category("Chart Formatting"), System.ComponentModel.Description("use comma separators for numbers later than 1,000."), DefaultValue(True)>
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property UseAxisCommaFormatting() As Boolean
         Get
-            Return vuh
+            Return m_UseAxisCommaFormatting
         End Get
         Set(ByVal value As Boolean)
-            vuh = value
+            m_UseAxisCommaFormatting = value
 
             ' Select Case True runs the first case whose expression is True. Exactly one of the
             ' two cases matches any Boolean.
@@ -191,64 +191,64 @@ Partial Public Class DoubleLogChartControl
 #End Region
 
 #Region " Legend "
-    Private vui As Boolean
+    Private m_ShowLegend1 As Boolean
     <Category("Chart Formatting"), DefaultValue(True)>
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property ShowLegend1() As Boolean
         Get
-            Return vui
+            Return m_ShowLegend1
         End Get
         Set(ByVal value As Boolean)
-            vui = value
+            m_ShowLegend1 = value
             ' The legend is looked up by name on each access, so renaming it in the chart breaks
             ' this setter.
-            Legend.Enabled = vui
+            Legend.Enabled = m_ShowLegend1
             NotifyPropertyChanged(k.agb.awqd(40844))
         End Set
     End Property
 
-    Private vuj As Boolean
+    Private m_ShowLegend2 As Boolean
     <Category("Chart Formatting"), DefaultValue(True)>
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property ShowLegend2() As Boolean
         Get
-            Return vuj
+            Return m_ShowLegend2
         End Get
         Set(ByVal value As Boolean)
-            vuj = value
+            m_ShowLegend2 = value
             NotifyPropertyChanged(k.agb.awqd(44984))
         End Set
     End Property
 
-    Private vuk As Boolean
+    Private m_ShowMarkerLegend As Boolean
     <Category("Chart Formatting"), DefaultValue(True)>
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property ShowMarkerLegend() As Boolean
         Get
-            Return vuk
+            Return m_ShowMarkerLegend
         End Get
         Set(ByVal value As Boolean)
-            vuk = value
+            m_ShowMarkerLegend = value
             ' Legend3 is shown or hidden independently of the main legend.
             Legend3.Enabled = value
             NotifyPropertyChanged(k.agb.awqd(44988))
         End Set
     End Property
 
-    Private vul As Boolean
+    Private m_ShowMinorGridlines As Boolean
     <Category("Chart Formatting"), DefaultValue(True)>
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property ShowMinorGridlines() As Boolean
         Get
-            Return vul
+            Return m_ShowMinorGridlines
         End Get
         Set(ByVal value As Boolean)
-            vul = value
+            m_ShowMinorGridlines = value
             ' The chart area is found by name here but by index 0 in UseAxisCommaFormatting. Both
             ' must refer to the same area.
-            Chart1.ChartAreas(k.agb.awqd(27960)).AxisX.MinorGrid.Enabled = vul
+            Chart1.ChartAreas(k.agb.awqd(27960)).AxisX.MinorGrid.Enabled = m_ShowMinorGridlines
             ' Both axes always share one minor-grid setting.
-            Chart1.ChartAreas(k.agb.awqd(27960)).AxisY.MinorGrid.Enabled = vul
+            Chart1.ChartAreas(k.agb.awqd(27960)).AxisY.MinorGrid.Enabled = m_ShowMinorGridlines
             NotifyPropertyChanged(k.agb.awqd(40848))
         End Set
     End Property
@@ -267,21 +267,21 @@ Partial Public Class DoubleLogChartControl
         End Get
     End Property
 
-    Private vum As List(Of Point3)
+    Private m_IntersectPoints As List(Of Point3)
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Public ReadOnly Property IntersectPoints As List(Of Point3)
         Get
             ' The stored list itself is returned, so callers that modify it change the control's
             ' data.
-            Return vum
+            Return m_IntersectPoints
         End Get
     End Property
 
-    Private vun As List(Of Point3)
+    Private m_AltIntersectPoints As List(Of Point3)
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Public ReadOnly Property AltIntersectPoints As List(Of Point3)
         Get
-            Return vun
+            Return m_AltIntersectPoints
         End Get
     End Property
 
@@ -423,74 +423,74 @@ Partial Public Class DoubleLogChartControl
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Private ReadOnly Property NamedSeries1 As Series
         Get
-            Return Chart1.Series(vsn)
+            Return Chart1.Series(m_DcsSeriesName)
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Private ReadOnly Property NamedSeries2 As Series
         Get
-            Return Chart1.Series(vso)
+            Return Chart1.Series(m_ScsSeriesName)
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Private ReadOnly Property NamedSeries3 As Series
         Get
-            Return Chart1.Series(vsp)
+            Return Chart1.Series(m_DtsSeriesName)
         End Get
     End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Private ReadOnly Property StsSeries As Series
         Get
-            Return Chart1.Series(vsq)
+            Return Chart1.Series(m_StsSeriesName)
         End Get
     End Property
 
-    Private vuo As Boolean
+    Private m_ShowSTS As Boolean
 
     <DefaultValue(False)>
     Public Property ShowSTS As Boolean
         Get
-            Return vuo
+            Return m_ShowSTS
         End Get
         Set(value As Boolean)
             ' The field is stored before the full redraw and the notification, so listeners that
             ' read ShowSTS see the new value.
-            vuo = value
+            m_ShowSTS = value
 
             UpdatePlot()
             NotifyPropertyChanged(k.agb.awqd(44992))
         End Set
     End Property
 
-    Private vup As Boolean
+    Private m_ShowSCS As Boolean
 
     <DefaultValue(False)>
     Public Property ShowSCS As Boolean
         Get
-            Return vup
+            Return m_ShowSCS
         End Get
         Set(value As Boolean)
             ' Same order as ShowSTS: store, redraw all series, then notify.
-            vup = value
+            m_ShowSCS = value
 
             UpdatePlot()
             NotifyPropertyChanged(k.agb.awqd(44996))
         End Set
     End Property
 
-    Private vuq As Boolean
+    Private m_ShowDTS As Boolean
 
     <DefaultValue(True)>
     Public Property ShowDTS As Boolean
         Get
-            Return vuq
+            Return m_ShowDTS
         End Get
         Set(value As Boolean)
             ' Same order as ShowSTS: store, redraw all series, then notify.
-            vuq = value
+            m_ShowDTS = value
 
             UpdatePlot()
             NotifyPropertyChanged(k.agb.awqd(45000))

@@ -7,46 +7,46 @@ Partial Public Class DoubleLogChartControl
 
     Private vsz As Double
 
-    Private vur As Boolean
+    Private m_ShowDCS As Boolean
 
-    Private vus As Double
+    Private m_DynamicCompressiveStrength As Double
 
-    Private vut As Boolean
+    Private m_DynamicCompressiveStrengthShown As Boolean
 
-    Private vuu As Double
+    Private m_StaticCompressiveStrength As Double
 
-    Private vuv As Boolean
+    Private m_StaticCompressiveStrengthShown As Boolean
 
-    Private vuw As Double
+    Private m_DynamicTensileStrength As Double
 
-    Private vux As Boolean
+    Private m_DynamicTensileStrengthShown As Boolean
 
-    Private vuy As Double
+    Private m_StaticTensileStrength As Double
 
-    Private vuz As Boolean
-    Private vva As Boolean
+    Private m_StaticTensileStrengthShown As Boolean
+    Private m_CanBeReflected As Boolean
 
-    Private vvb As Boolean
+    Private m_PreventClick As Boolean
 
-    Private vvc As UUBase.Common.DataStructures.ExtendedBindingList(Of UUBase.Common.Core.PointMarker)
+    Private m_MarkerList As UUBase.Common.DataStructures.ExtendedBindingList(Of UUBase.Common.Core.PointMarker)
 
     Private WithEvents _OriginalReflectionPoint As UUBase.Common.Core.PointMarker
 
-    Private vvf As Boolean
+    Private m_IsStandAlone As Boolean
 
-    Private vvg As Integer
+    Private m_DisplayedDigits As Integer
 
-    Private vvh As Boolean
+    Private m_DisplayTrailingZeros As Boolean
 
 #Region "Customcurve"
 
     <DefaultValue(True)>
     Public Property ShowDCS As Boolean
         Get
-            Return vur
+            Return m_ShowDCS
         End Get
         Set(value As Boolean)
-            vur = value
+            m_ShowDCS = value
             UpdatePlot()
             NotifyPropertyChanged("ShowDCS")
         End Set
@@ -56,19 +56,19 @@ Partial Public Class DoubleLogChartControl
     <Browsable(False), DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)>
     Public Property DynamicCompressiveStrength As Double
         Get
-            Return vus
+            Return m_DynamicCompressiveStrength
         End Get
         Set(value As Double)
             ' This comparison runs before the MPa-to-kPa conversion below. A negative value only
             ' clears the display flag; the stored strength and the plotted points stay, and no
             ' change is raised.
-            If vus <> value Then
+            If m_DynamicCompressiveStrength <> value Then
                 If value < 0 Then
-                    vut = False
+                    m_DynamicCompressiveStrengthShown = False
                 Else
                     ' The input is in MPa and is stored in kPa, so 150 MPa is kept as 150000. The
                     ' getter returns the kPa figure.
-                    vus = Pressure.Convert(value, Pressure.unit.MPa, Pressure.unit.kPa)
+                    m_DynamicCompressiveStrength = Pressure.Convert(value, Pressure.unit.MPa, Pressure.unit.kPa)
 
                     ' The old points are cleared even when the new value is zero, so zero removes
                     ' the line but still stores 0 and raises the change.
@@ -77,9 +77,9 @@ Partial Public Class DoubleLogChartControl
                         ' The redraw runs before the flag is set, so during this redraw the flag
                         ' still holds its previous value.
                         UpdatePlot()
-                        vut = True
+                        m_DynamicCompressiveStrengthShown = True
                     Else
-                        vut = False
+                        m_DynamicCompressiveStrengthShown = False
                     End If
                     NotifyPropertyChanged(PI_DYNAMIC_COMPRESSIVE_STRENGTH)
                 End If
@@ -91,22 +91,22 @@ Partial Public Class DoubleLogChartControl
     <DefaultValue(0)>
     Public Property StaticCompressiveStrength As Double
         Get
-            Return vuu
+            Return m_StaticCompressiveStrength
         End Get
         Set(value As Double)
-            If vuu <> value Then
+            If m_StaticCompressiveStrength <> value Then
                 If value < 0 Then
-                    vuv = False
+                    m_StaticCompressiveStrengthShown = False
                 Else
                     ' The input is in MPa and is stored in kPa, so 30 MPa is kept as 30000.
-                    vuu = Pressure.Convert(value, Pressure.unit.MPa, Pressure.unit.kPa)
+                    m_StaticCompressiveStrength = Pressure.Convert(value, Pressure.unit.MPa, Pressure.unit.kPa)
 
                     NamedSeries2.Points.Clear()
                     If value > 0 AndAlso CanBeReflected Then
                         UpdatePlot()
-                        vuv = True
+                        m_StaticCompressiveStrengthShown = True
                     Else
-                        vuv = False
+                        m_StaticCompressiveStrengthShown = False
                     End If
 
                     NotifyPropertyChanged(PI_STATIC_COMPRESSIVE_STRENGTH)
@@ -119,22 +119,22 @@ Partial Public Class DoubleLogChartControl
     <Browsable(False), DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)>
     Public Property DynamicTensileStrength As Double
         Get
-            Return vuw
+            Return m_DynamicTensileStrength
         End Get
         Set(value As Double)
-            If vuw <> value Then
+            If m_DynamicTensileStrength <> value Then
                 If value < 0 Then
-                    vux = False
+                    m_DynamicTensileStrengthShown = False
                 Else
                     ' The input is in MPa and is stored in kPa, so 12 MPa is kept as 12000.
-                    vuw = Pressure.Convert(value, Pressure.unit.MPa, Pressure.unit.kPa)
+                    m_DynamicTensileStrength = Pressure.Convert(value, Pressure.unit.MPa, Pressure.unit.kPa)
 
                     NamedSeries3.Points.Clear()
                     If value > 0 AndAlso CanBeReflected Then
                         UpdatePlot()
-                        vux = True
+                        m_DynamicTensileStrengthShown = True
                     Else
-                        vux = False
+                        m_DynamicTensileStrengthShown = False
                     End If
                     NotifyPropertyChanged(PI_DYNAMIC_TENSILE_STRENGTH)
                 End If
@@ -146,24 +146,24 @@ Partial Public Class DoubleLogChartControl
     <Browsable(False), DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)>
     Public Property StaticTensileStrength As Double
         Get
-            Return vuy
+            Return m_StaticTensileStrength
         End Get
         Set(value As Double)
 
-            If vuy <> value Then
+            If m_StaticTensileStrength <> value Then
                 If value < 0 Then
-                    vuz = False
+                    m_StaticTensileStrengthShown = False
                 Else
                     ' The input is in MPa and is stored in kPa, so 8 MPa is kept as 8000.
-                    vuy = Pressure.Convert(value, Pressure.unit.MPa, Pressure.unit.kPa)
+                    m_StaticTensileStrength = Pressure.Convert(value, Pressure.unit.MPa, Pressure.unit.kPa)
 
                     STSSeries.Points.Clear()
 
                     If value > 0 AndAlso CanBeReflected Then
                         UpdatePlot()
-                        vuz = True
+                        m_StaticTensileStrengthShown = True
                     Else
-                        vuz = False
+                        m_StaticTensileStrengthShown = False
                     End If
                     NotifyPropertyChanged(PI_STATIC_TENSILE_STRENGTH)
                 End If
@@ -175,13 +175,13 @@ Partial Public Class DoubleLogChartControl
     <DefaultValue(True)>
     Public Property CanBeReflected As Boolean
         Get
-            Return vva
+            Return m_CanBeReflected
         End Get
         Set(value As Boolean)
             ' There is no redraw or change event here. A new value only takes effect at the next
             ' UpdatePlot or strength assignment.
-            If vva <> value Then
-                vva = value
+            If m_CanBeReflected <> value Then
+                m_CanBeReflected = value
             End If
         End Set
     End Property
@@ -190,11 +190,11 @@ Partial Public Class DoubleLogChartControl
     <System.ComponentModel.Browsable(False), DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)>
     Public Property PreventClick As Boolean
         Get
-            Return vvb
+            Return m_PreventClick
         End Get
         Set(value As Boolean)
-            If vvb <> value Then
-                vvb = value
+            If m_PreventClick <> value Then
+                m_PreventClick = value
                 NotifyPropertyChanged("PreventClick")
             End If
         End Set
@@ -206,26 +206,26 @@ Partial Public Class DoubleLogChartControl
     Public Property MarkerList As UUBase.Common.DataStructures.ExtendedBindingList(Of UUBase.Common.Core.PointMarker)
         Get
             ' The list is created on first read, so callers never get Nothing from the getter.
-            If vvc Is Nothing Then
-                vvc = New UUBase.Common.DataStructures.ExtendedBindingList(Of UUBase.Common.Core.PointMarker)
-                AddHandler vvc.ItemAdded, AddressOf ItemAdded_Event
+            If m_MarkerList Is Nothing Then
+                m_MarkerList = New UUBase.Common.DataStructures.ExtendedBindingList(Of UUBase.Common.Core.PointMarker)
+                AddHandler m_MarkerList.ItemAdded, AddressOf ItemAdded_Event
             End If
-            Return vvc
+            Return m_MarkerList
         End Get
         Set(value As UUBase.Common.DataStructures.ExtendedBindingList(Of UUBase.Common.Core.PointMarker))
 
             ' Returning early on the same instance keeps the handler from being attached twice.
-            If vvc Is value Then Return
-            If vvc IsNot Nothing Then
+            If m_MarkerList Is value Then Return
+            If m_MarkerList IsNot Nothing Then
                 ' Detaching from the old list stops a replaced list from still triggering
                 ' ItemAdded here. Assigning Nothing means the next read creates a fresh list.
-                RemoveHandler vvc.ItemAdded, AddressOf ItemAdded_Event
+                RemoveHandler m_MarkerList.ItemAdded, AddressOf ItemAdded_Event
             End If
 
-            vvc = value
+            m_MarkerList = value
 
-            If vvc IsNot Nothing Then
-                AddHandler vvc.ItemAdded, AddressOf ItemAdded_Event
+            If m_MarkerList IsNot Nothing Then
+                AddHandler m_MarkerList.ItemAdded, AddressOf ItemAdded_Event
             End If
 
 
@@ -275,10 +275,10 @@ Partial Public Class DoubleLogChartControl
     <DefaultValue(False)>
     Public Property IsStandAlone As Boolean
         Get
-            Return vvf
+            Return m_IsStandAlone
         End Get
         Set(value As Boolean)
-            vvf = value
+            m_IsStandAlone = value
             NotifyPropertyChanged("IsStandAlone")
         End Set
     End Property
@@ -384,10 +384,10 @@ Partial Public Class DoubleLogChartControl
     <DefaultValue(3)>
     Public Property DisplayedDigits As Integer Implements CalteNor.IDisplayDecimals.DisplayedDigits
         Get
-            Return vvg
+            Return m_DisplayedDigits
         End Get
         Set(value As Integer)
-            vvg = value
+            m_DisplayedDigits = value
             ' Assigning the property to itself runs its setter again with the new digit count
             ' already in place.
             UseAxisCommaFormatting = UseAxisCommaFormatting
@@ -398,28 +398,28 @@ Partial Public Class DoubleLogChartControl
 
     Public Property DisplayTrailingZeros As Boolean Implements CalteNor.IDisplayDecimals.DisplayTrailingZeros
         Get
-            Return vvh
+            Return m_DisplayTrailingZeros
         End Get
         Set(value As Boolean)
             ' Unlike ShowDCS and IsStandAlone, this property notifies and redraws only when the
             ' value actually changes.
-            If vvh <> value Then
-                vvh = value
+            If m_DisplayTrailingZeros <> value Then
+                m_DisplayTrailingZeros = value
                 NotifyPropertyChanged("DisplayTrailingZeros")
                 UpdatePlot()
             End If
         End Set
     End Property
 
-    Private vvi As Boolean
+    Private m_IsCustomDataEntry As Boolean
     <DefaultValue(False)>
     Public Property IsCustomDataEntry As Boolean
         Get
-            Return vvi
+            Return m_IsCustomDataEntry
         End Get
         Set(value As Boolean)
 
-            vvi = value
+            m_IsCustomDataEntry = value
 
             UpdatePlot()
             NotifyPropertyChanged("IsCustomDataEntry")
@@ -428,10 +428,10 @@ Partial Public Class DoubleLogChartControl
 
     Public Property PreventUpdate As Boolean
         Get
-            Return vvj
+            Return m_PreventUpdate
         End Get
         Set(value As Boolean)
-            vvj = value
+            m_PreventUpdate = value
         End Set
     End Property
 
@@ -480,5 +480,5 @@ Partial Public Class DoubleLogChartControl
 
     End Sub
 
-    Private vvj As Boolean
+    Private m_PreventUpdate As Boolean
 End Class

@@ -357,16 +357,16 @@ Partial Public Class DoubleLogChartControl
     Public Sub New()
         InitializeComponent()
         ' The series names the strength lines are looked up by (NamedSeries1-3, StsSeries).
-        vsn = DCSSeriesName
-        vso = SCSSeriesName
-        vsp = DTSSeriesName
-        vsq = STSSeriesName
+        m_DcsSeriesName = DCSSeriesName
+        m_ScsSeriesName = SCSSeriesName
+        m_DtsSeriesName = DTSSeriesName
+        m_StsSeriesName = STSSeriesName
         ' The designer's axis titles.
         hyperLinkYAxis = "Y_Title"
         hyperLinkXAxis = "X_Title"
         m_lstLineSetList = New List(Of AttenuationReflectionLine)
-        vum = New List(Of Point3)
-        vun = New List(Of Point3)
+        m_IntersectPoints = New List(Of Point3)
+        m_AltIntersectPoints = New List(Of Point3)
         ' The chart draws into these series; the designer's chart holds none of them.
         Dim pointSeries As String() = {DataPointsSeriesName, ExcludedDataPointsSeriesName, IntersectsSeriesName, ShotSiteSeriesName, PointsOfInterestSeriesName, OriginalReflectionPointSeriesName}
         Dim lineSeries As String() = {FitSeriesName, AltFitSeriesName, TopFitSeriesName, BottomFitSeriesName, ReflectedFitSeriesName, ExtendedReflectedFitSeriesName,
@@ -386,15 +386,15 @@ Partial Public Class DoubleLogChartControl
         m_blnIsPointBlastType = True
         m_blnIsWeightScaled = True
         m_blnIsPPVShown = True
-        vva = True
-        vur = True
-        vuq = True
-        vui = True
-        vuj = True
-        vuk = True
-        vul = True
-        vuh = True
-        vvg = 3
+        m_CanBeReflected = True
+        m_ShowDCS = True
+        m_ShowDTS = True
+        m_ShowLegend1 = True
+        m_ShowLegend2 = True
+        m_ShowMarkerLegend = True
+        m_ShowMinorGridlines = True
+        m_UseAxisCommaFormatting = True
+        m_DisplayedDigits = 3
     End Sub
 
     Private ReadOnly Property DataPointSeries As Series
