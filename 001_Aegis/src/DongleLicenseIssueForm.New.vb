@@ -1,7 +1,7 @@
 Imports UUBase.Licensing.Interfaces.Dongle
 
 ''' <summary>
-''' The dongle licence dialog as the main form uses it (Main.12: its message, the key it was shown
+''' The dongle licence dialog as the main form uses it (Main.DongleAndLicenseNotices.vb: its message, the key it was shown
 ''' for, and the event once it is shown). The dialog's key search, request and update buttons
 ''' (DongleLicenseIssueForm.vb) stay out of the build: they need the dongle licence classes
 ''' (DongleLicense, RSAHelper, UserLicenseInformation), which are not written.

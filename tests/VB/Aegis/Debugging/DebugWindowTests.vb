@@ -4,7 +4,7 @@ Imports DevComponents.DotNetBar
 Namespace Aegis.Debugging
 
     ''' <summary>
-    ''' The developer debug window (Ctrl+Shift+D on the main window, Main.15): it opens with its tool groups in its
+    ''' The developer debug window (Ctrl+Shift+D on the main window, Main.KeysAndViewButtons.vb): it opens with its tool groups in its
     ''' panel, and a licensing tool run without a licence object says so (no licence is made).
     ''' </summary>
     Public Class DebugWindowTests

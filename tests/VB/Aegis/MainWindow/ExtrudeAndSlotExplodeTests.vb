@@ -14,7 +14,7 @@ Namespace Aegis.MainWindow
             ' One Surpac string (number, Y, X, Z): 10 m north.
             IO.File.WriteAllLines(file, {"drive,01-Jan-20,,", "1,0,0,0,", "1,10,0,0,", "0,0,0,0,"})
             Using window As New RibbonWindow()
-                ' As the project tree's polyline folder offers it (Main.18.vb): the file picked, then OK.
+                ' As the project tree's polyline folder offers it (Main.ProjectTreeNodeActions.vb): the file picked, then OK.
                 Dim import As New Global.Aegis.ImportPolylineForm(window.Settings)
                 window.Main.ShowChildForm(import)
                 ModalDialogs.PickFile(file)

@@ -56,7 +56,7 @@ Namespace Aegis.MainWindow
         End Sub
 
         ''' <summary>
-        ''' Renaming holes edits a new project's naming rules in the window Main.23.vb opens (the commands then title it
+        ''' Renaming holes edits a new project's naming rules in the window Main.LaserLinesBlastsAndHoleRenaming.vb opens (the commands then title it
         ''' with a hidden string, which finds nothing): leading zeros pad to the control's two digits at least.
         ''' </summary>
         <Fact>
@@ -86,7 +86,7 @@ Namespace Aegis.MainWindow
         <Fact>
         Public Sub NewSlotPatternTakesAHoleClickedInAndIsSavedToTheGallery()
             Using window As New RibbonWindow()
-                ' As the slot gallery's "New" entry does (Main.14.vb; the gallery is one for the program, so the windows
+                ' As the slot gallery's "New" entry does (Main.ScenariosBlastsAndGalleries.vb; the gallery is one for the program, so the windows
                 ' of earlier tests still listen to it).
                 window.Main.ShowChildForm(New Global.Aegis.SlotPatternEditor3(window.Settings, Nothing))
                 Application.DoEvents()

@@ -4,7 +4,7 @@ Imports System.Reflection
 Namespace Aegis.Reports
 
     ''' <summary>
-    ''' A new scenario report from the ribbon gallery's "New" (Main.14, On_ReportNewOrEditInvoked with no template): the
+    ''' A new scenario report from the ribbon gallery's "New" (Main.ScenariosBlastsAndGalleries.vb, On_ReportNewOrEditInvoked with no template): the
     ''' editor opens on its one blank page, its preview opens and the preview's print button prints the report, through the
     ''' print dialog, to the default printer. That is a CUPS PDF queue (Mono finds printers through CUPS; CI installs and starts one), which
     ''' writes a PDF file into the printing user's PDF folder.
@@ -50,7 +50,7 @@ Namespace Aegis.Reports
             Assert.True(Threading.SpinWait.SpinUntil(Function() PdfsSince(start).Any(), 60000))
         End Sub
 
-        ''' <summary>Export all templates (Main.21, the application menu) of a project never saved offers the folder to export to.</summary>
+        ''' <summary>Export all templates (Main.EmailPrintAndSettingsBackup.vb, the application menu) of a project never saved offers the folder to export to.</summary>
         <Fact>
         Public Sub ExportOfAllTemplatesOfAnUnsavedProjectAsksForItsFolder()
             Dim asked = False

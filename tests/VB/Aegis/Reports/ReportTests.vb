@@ -85,7 +85,7 @@ Namespace Aegis.Reports
         End Function
 
         ''' <summary>
-        ''' The main window's way with a ring-set template (Main.14, gallery item clicked): the report the template makes for
+        ''' The main window's way with a ring-set template (Main.ScenariosBlastsAndGalleries.vb, gallery item clicked): the report the template makes for
         ''' the ring set (a ring page for each ring, with the ring menu's detonator count and explosive tables) is kept with the ring set,
         ''' each page is drawn as the preview draws it, and the report is written with the project and read back.
         ''' </summary>
