@@ -9,8 +9,8 @@ Partial Public Class Main
     Implements INotifyPropertyChanged
 
 #Region "Class variables for supporting the populating the ComboBoxex on the Tool Ribbon Bar"
-    Private myb As ComboBoxProviderManager2(Of UUBase.Common.Core.Rock)
-    Private myc As ComboBoxProviderManager2(Of UUBase.Common.Core.Rock)
+    Private myOreComboProvider As ComboBoxProviderManager2(Of UUBase.Common.Core.Rock)
+    Private myHostRockComboProvider As ComboBoxProviderManager2(Of UUBase.Common.Core.Rock)
 #End Region
 
 #Region "Global Settings parameter"
@@ -154,13 +154,13 @@ Partial Public Class Main
 #Region "Populates the Tool Ribbon Bar combo boxes"
 
     Private Sub HANGING_wall_rock_Populate3()
-        ' Each manager is checked on its own; myb is filled from the ore and myc from the host
+        ' Each manager is checked on its own; myOreComboProvider is filled from the ore and myHostRockComboProvider from the host
         ' rock.
-        If myb IsNot Nothing Then
-            myb.PopulateActiveComboBox(myu.ActiveProject.Ore)
+        If myOreComboProvider IsNot Nothing Then
+            myOreComboProvider.PopulateActiveComboBox(myu.ActiveProject.Ore)
         End If
-        If myc IsNot Nothing Then
-            myc.PopulateActiveComboBox(myu.ActiveProject.HostRock)
+        If myHostRockComboProvider IsNot Nothing Then
+            myHostRockComboProvider.PopulateActiveComboBox(myu.ActiveProject.HostRock)
         End If
     End Sub
 

@@ -131,19 +131,19 @@ Partial Public Class Main
 
         ' Taken out of the form's own Controls so that the dock container is its only host.
         Me.Controls.Remove(CadViewport)
-        mxn = Me.DotNetBarManager1.CreateDockContainerItem(CadViewport, My.Resources.UI_Strings.str_View, My.Resources.mesh_16x16_blue)
+        myViewportDockItem = Me.DotNetBarManager1.CreateDockContainerItem(CadViewport, My.Resources.UI_Strings.str_View, My.Resources.mesh_16x16_blue)
         ' Only the viewport is opened in the document site here; the other dock items are created
         ' but not opened.
-        DotNetBarManager1.OpenDockContainerDockSite(mxn, DevComponents.DotNetBar.eDockSide.Document, Nothing)
+        DotNetBarManager1.OpenDockContainerDockSite(myViewportDockItem, DevComponents.DotNetBar.eDockSide.Document, Nothing)
 
-        mxo = Me.DotNetBarManager1.CreateDockContainerItem(StopeLayoutControl, My.Resources.UI_Strings.str_Long_Section_View, Nothing)
-        mxp = Me.DotNetBarManager1.CreateDockContainerItem(StopeLayoutControl_other, My.Resources.UI_Strings.str_Plan_View, Nothing)
-        mxs = Me.DotNetBarManager1.CreateDockContainerItem(StopeLayoutGridControl, My.Resources.UI_Strings.str_Stope_Layout_Table, Nothing)
+        myLongSectionDockItem = Me.DotNetBarManager1.CreateDockContainerItem(StopeLayoutControl, My.Resources.UI_Strings.str_Long_Section_View, Nothing)
+        myPlanViewDockItem = Me.DotNetBarManager1.CreateDockContainerItem(StopeLayoutControl_other, My.Resources.UI_Strings.str_Plan_View, Nothing)
+        myStopeLayoutTableDockItem = Me.DotNetBarManager1.CreateDockContainerItem(StopeLayoutGridControl, My.Resources.UI_Strings.str_Stope_Layout_Table, Nothing)
 
-        mxq = Me.DotNetBarManager1.CreateDockContainerItem(holeLayoutControl, My.Resources.UI_Strings.str_Hole_Layout_View, Nothing)
-        mxr = Me.DotNetBarManager1.CreateDockContainerItem(holeGridControl, My.Resources.UI_Strings.str_Holes2, Nothing)
-        mxt = Me.DotNetBarManager1.CreateDockContainerItem(chargeGrid, My.Resources.UI_Strings.str_Charges2, Nothing)
-        mxu = Me.DotNetBarManager1.CreateDockContainerItem(primingPointGrid, My.Resources.UI_Strings.str_Priming_Points1, Nothing)
+        myHoleLayoutDockItem = Me.DotNetBarManager1.CreateDockContainerItem(holeLayoutControl, My.Resources.UI_Strings.str_Hole_Layout_View, Nothing)
+        myHoleGridDockItem = Me.DotNetBarManager1.CreateDockContainerItem(holeGridControl, My.Resources.UI_Strings.str_Holes2, Nothing)
+        myChargeGridDockItem = Me.DotNetBarManager1.CreateDockContainerItem(chargeGrid, My.Resources.UI_Strings.str_Charges2, Nothing)
+        myPrimingPointGridDockItem = Me.DotNetBarManager1.CreateDockContainerItem(primingPointGrid, My.Resources.UI_Strings.str_Priming_Points1, Nothing)
 
         Me.AllowDrop = True
         CadViewport.AllowDrop = True
@@ -172,17 +172,17 @@ Partial Public Class Main
 
         AddHandler myu.Theme.PlannedHoleOverlaySettings.PropertyChanged, AddressOf Main_DocumentActivated
 
-        mxz = SlotGalleryBuilder2.GetInstance()
-        mxz.AttachToButtonSpecial(slotPatternButton, ringRibbonChunk.Font)
+        mySlotGallery = SlotGalleryBuilder2.GetInstance()
+        mySlotGallery.AttachToButtonSpecial(slotPatternButton, ringRibbonChunk.Font)
 
         ' GetInstance returns a shared builder, so handlers from an earlier load would still be
         ' attached; removing first keeps exactly one subscription. RemoveHandler with a new
         ' delegate works because delegates compare equal by target and method.
-        RemoveHandler mxz.ItemSelected, (New GalleryBuilder2(Of UUBase.Common.Core.SlotPattern).ItemSelectedEventHandler(AddressOf OnSetActiveSlotPattern))
-        RemoveHandler mxz.ItemNewOrEditInvoked, AddressOf OnItemNewOrEditInvoked
+        RemoveHandler mySlotGallery.ItemSelected, (New GalleryBuilder2(Of UUBase.Common.Core.SlotPattern).ItemSelectedEventHandler(AddressOf OnSetActiveSlotPattern))
+        RemoveHandler mySlotGallery.ItemNewOrEditInvoked, AddressOf OnItemNewOrEditInvoked
 
-        AddHandler mxz.ItemSelected, (New GalleryBuilder2(Of UUBase.Common.Core.SlotPattern).ItemSelectedEventHandler(AddressOf OnSetActiveSlotPattern))
-        AddHandler mxz.ItemNewOrEditInvoked, AddressOf OnItemNewOrEditInvoked
+        AddHandler mySlotGallery.ItemSelected, (New GalleryBuilder2(Of UUBase.Common.Core.SlotPattern).ItemSelectedEventHandler(AddressOf OnSetActiveSlotPattern))
+        AddHandler mySlotGallery.ItemNewOrEditInvoked, AddressOf OnItemNewOrEditInvoked
 
         ringSetReportGallery = New ReportGalleryBuilder2(Report.ReportType.RingSetReport)
 
@@ -201,20 +201,20 @@ Partial Public Class Main
         AddHandler scenarioReportGallery.ReportNewOrEditInvoked, AddressOf On_ReportNewOrEditInvoked
 
         ' Unlike the other report galleries, this one is not attached to a ribbon button.
-        mxv = New ReportGalleryBuilder2(Report.ReportType.ProjectReport)
-        AddHandler mxv.ItemSelected, AddressOf On_ReportGallery_ItemSelected
-        AddHandler mxv.ReportNewOrEditInvoked, AddressOf On_ReportNewOrEditInvoked
+        myReportGallery = New ReportGalleryBuilder2(Report.ReportType.ProjectReport)
+        AddHandler myReportGallery.ItemSelected, AddressOf On_ReportGallery_ItemSelected
+        AddHandler myReportGallery.ReportNewOrEditInvoked, AddressOf On_ReportNewOrEditInvoked
 
-        mya = New GalleryBuilder2(Of UUBase.Common.Core.Legend)(myu.Legends, My.Resources.UI_Strings.str_Legend, My.Resources.UI_Strings.str_calmeZo_Aegis_Legend_Legend_Legend) With {.HeaderText = My.Resources.UI_Strings.str_Legends}
-        mya.AttachToCombo(legendComboBox, LegendComboOptions)
-        AddHandler mya.ItemNewOrEditInvoked, AddressOf LegendGallery_PropertiesClicked
-        AddHandler mya.ItemSelected, AddressOf LegendGallery_ItemClicked
+        myLegendGallery = New GalleryBuilder2(Of UUBase.Common.Core.Legend)(myu.Legends, My.Resources.UI_Strings.str_Legend, My.Resources.UI_Strings.str_calmeZo_Aegis_Legend_Legend_Legend) With {.HeaderText = My.Resources.UI_Strings.str_Legends}
+        myLegendGallery.AttachToCombo(legendComboBox, LegendComboOptions)
+        AddHandler myLegendGallery.ItemNewOrEditInvoked, AddressOf LegendGallery_PropertiesClicked
+        AddHandler myLegendGallery.ItemSelected, AddressOf LegendGallery_ItemClicked
 
         ' Both providers list the same Rocks collection of the active repository.
-        myb = New ComboBoxProviderManager2(Of UUBase.Common.Core.Rock)(ActiveOreComboBox, myu.ActiveRepository.Rocks)
-        AddHandler myb.ItemSelected, AddressOf _AegisProjectTreeControl_OreChanged
-        myc = New ComboBoxProviderManager2(Of UUBase.Common.Core.Rock)(ActiveHostRockComboBox, myu.ActiveRepository.Rocks)
-        AddHandler myc.ItemSelected, AddressOf _AegisProjectTreeControl_HostRockChanged
+        myOreComboProvider = New ComboBoxProviderManager2(Of UUBase.Common.Core.Rock)(ActiveOreComboBox, myu.ActiveRepository.Rocks)
+        AddHandler myOreComboProvider.ItemSelected, AddressOf _AegisProjectTreeControl_OreChanged
+        myHostRockComboProvider = New ComboBoxProviderManager2(Of UUBase.Common.Core.Rock)(ActiveHostRockComboBox, myu.ActiveRepository.Rocks)
+        AddHandler myHostRockComboProvider.ItemSelected, AddressOf _AegisProjectTreeControl_HostRockChanged
 
         InitializeBackstageView()
 

@@ -9,8 +9,8 @@ Imports UUBase
 Partial Public Class Main
     Inherits DevComponents.DotNetBar.Office2007RibbonForm
 
-    Dim mxn, mxo, mxp, mxq, mxr, mxs, mxt, mxu As DockContainerItem
-    Dim mzk As Integer
+    Dim myViewportDockItem, myLongSectionDockItem, myPlanViewDockItem, myHoleLayoutDockItem, myHoleGridDockItem, myStopeLayoutTableDockItem, myChargeGridDockItem, myPrimingPointGridDockItem As DockContainerItem
+    Dim myCurrentStateIndex As Integer
 
     ''' <summary>
     ''' Setting TopMost to True and then back to its old value brings the window to the front
@@ -155,60 +155,60 @@ Partial Public Class Main
 
     Private Sub Display3DViewButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Display3DViewButton.Click
         ' The dock item for the 3D view is created once and reused on later clicks.
-        If mxn Is Nothing Then
-            mxn = DotNetBarManager1.CreateDockContainerItem(Me.CadViewport, My.Resources.UI_Strings.str_View, My.Resources.mesh_16x16_blue)
+        If myViewportDockItem Is Nothing Then
+            myViewportDockItem = DotNetBarManager1.CreateDockContainerItem(Me.CadViewport, My.Resources.UI_Strings.str_View, My.Resources.mesh_16x16_blue)
         End If
-        DotNetBarManager1.OpenDockContainerOnActive(mxn)
+        DotNetBarManager1.OpenDockContainerOnActive(myViewportDockItem)
     End Sub
 
     Private Sub DisplayPlanViewButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisplayPlanViewButton.Click
         ' The plan view is closed before being reopened on the active dock site.
-        DotNetBarManager1.CloseDockContainerItem(mxp)
+        DotNetBarManager1.CloseDockContainerItem(myPlanViewDockItem)
 
         ' The plan control and its dock item are each created once and kept for reuse.
         If StopeLayoutControl_other Is Nothing Then StopeLayoutControl_other = New StopeLayoutControl(Me.myu, Me, Me.StateManager, StopeLayoutControl.ViewType.PlanView)
-        If mxp Is Nothing Then mxp = DotNetBarManager1.CreateDockContainerItem(StopeLayoutControl_other, My.Resources.UI_Strings.str_Plan_View, Nothing)
-        DotNetBarManager1.OpenDockContainerOnActive(mxp)
+        If myPlanViewDockItem Is Nothing Then myPlanViewDockItem = DotNetBarManager1.CreateDockContainerItem(StopeLayoutControl_other, My.Resources.UI_Strings.str_Plan_View, Nothing)
+        DotNetBarManager1.OpenDockContainerOnActive(myPlanViewDockItem)
     End Sub
 
     Private Sub DisplayLongSectionViewButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisplayLongSectionViewButton.Click
-        DotNetBarManager1.CloseDockContainerItem(mxo)
+        DotNetBarManager1.CloseDockContainerItem(myLongSectionDockItem)
 
         ' The long-section view follows the same close, create-once, reopen pattern as the plan
         ' view.
         If StopeLayoutControl Is Nothing Then StopeLayoutControl = New StopeLayoutControl(Me.myu, Me, Me.StateManager, StopeLayoutControl.ViewType.LongSection)
-        If mxo Is Nothing Then mxo = DotNetBarManager1.CreateDockContainerItem(StopeLayoutControl, My.Resources.UI_Strings.str_Long_Section_View, Nothing)
-        DotNetBarManager1.OpenDockContainerOnActive(mxo)
+        If myLongSectionDockItem Is Nothing Then myLongSectionDockItem = DotNetBarManager1.CreateDockContainerItem(StopeLayoutControl, My.Resources.UI_Strings.str_Long_Section_View, Nothing)
+        DotNetBarManager1.OpenDockContainerOnActive(myLongSectionDockItem)
     End Sub
 
     Private Sub DisplayRingSectionViewButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisplayRingSectionViewButton.Click
-        DotNetBarManager1.CloseDockContainerItem(mxq)
+        DotNetBarManager1.CloseDockContainerItem(myHoleLayoutDockItem)
 
         ' The hole layout view follows the same close, create-once, reopen pattern.
         If HoleLayoutControl Is Nothing Then HoleLayoutControl = New HoleLayoutControl(Me.myu, Me, Me.StateManager)
-        If mxq Is Nothing Then mxq = DotNetBarManager1.CreateDockContainerItem(HoleLayoutControl, My.Resources.UI_Strings.str_Hole_Layout_View, Nothing)
-        DotNetBarManager1.OpenDockContainerOnActive(mxq)
+        If myHoleLayoutDockItem Is Nothing Then myHoleLayoutDockItem = DotNetBarManager1.CreateDockContainerItem(HoleLayoutControl, My.Resources.UI_Strings.str_Hole_Layout_View, Nothing)
+        DotNetBarManager1.OpenDockContainerOnActive(myHoleLayoutDockItem)
     End Sub
 
     Private Sub DisplayStopeGridViewButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisplayStopeGridViewButton.Click
         ' Grid views are not closed first; their dock items are created once and reopened.
-        If mxs Is Nothing Then mxs = DotNetBarManager1.CreateDockContainerItem(StopeLayoutGridControl, My.Resources.UI_Strings.str_Stope_Layout_Table, Nothing)
-        DotNetBarManager1.OpenDockContainerOnActive(mxs)
+        If myStopeLayoutTableDockItem Is Nothing Then myStopeLayoutTableDockItem = DotNetBarManager1.CreateDockContainerItem(StopeLayoutGridControl, My.Resources.UI_Strings.str_Stope_Layout_Table, Nothing)
+        DotNetBarManager1.OpenDockContainerOnActive(myStopeLayoutTableDockItem)
     End Sub
 
     Private Sub DisplayRingGridViewButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisplayRingGridViewButton.Click
-        If mxr Is Nothing Then mxr = DotNetBarManager1.CreateDockContainerItem(HoleGridControl, My.Resources.UI_Strings.str_Holes2, Nothing)
-        DotNetBarManager1.OpenDockContainerOnActive(mxr)
+        If myHoleGridDockItem Is Nothing Then myHoleGridDockItem = DotNetBarManager1.CreateDockContainerItem(HoleGridControl, My.Resources.UI_Strings.str_Holes2, Nothing)
+        DotNetBarManager1.OpenDockContainerOnActive(myHoleGridDockItem)
     End Sub
 
     Private Sub btn_charge_grid_view_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_charge_grid_view.Click
-        If mxt Is Nothing Then mxt = DotNetBarManager1.CreateDockContainerItem(ChargeGrid, My.Resources.UI_Strings.str_Charges2, Nothing)
-        DotNetBarManager1.OpenDockContainerOnActive(mxt)
+        If myChargeGridDockItem Is Nothing Then myChargeGridDockItem = DotNetBarManager1.CreateDockContainerItem(ChargeGrid, My.Resources.UI_Strings.str_Charges2, Nothing)
+        DotNetBarManager1.OpenDockContainerOnActive(myChargeGridDockItem)
     End Sub
 
     Private Sub btn_priming_point_grid_view_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_priming_point_grid_view.Click
-        If mxu Is Nothing Then mxu = DotNetBarManager1.CreateDockContainerItem(PrimingPointGrid, My.Resources.UI_Strings.str_Priming_Points1, Nothing)
-        DotNetBarManager1.OpenDockContainerOnActive(mxu)
+        If myPrimingPointGridDockItem Is Nothing Then myPrimingPointGridDockItem = DotNetBarManager1.CreateDockContainerItem(PrimingPointGrid, My.Resources.UI_Strings.str_Priming_Points1, Nothing)
+        DotNetBarManager1.OpenDockContainerOnActive(myPrimingPointGridDockItem)
     End Sub
 
     Private Sub DefaultViewButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DefaultViewButton.Click
@@ -235,7 +235,7 @@ Partial Public Class Main
 
     Private ReadOnly Property CurrentStateIndex As Integer
         Get
-            Return mzk
+            Return myCurrentStateIndex
         End Get
     End Property
 

@@ -279,7 +279,7 @@ Partial Public Class Main
 
         Me.DotNetBarManager1.OpenDockContainerDockSite(Me.ProjectDockableWindow, eDockSide.Left, New System.Drawing.Size(GetProjectWindowWidth(), 0))
 
-        Me.DotNetBarManager1.OpenDockContainerDockSite(Me.mxn, eDockSide.Document, New System.Drawing.Size())
+        Me.DotNetBarManager1.OpenDockContainerDockSite(Me.myViewportDockItem, eDockSide.Document, New System.Drawing.Size())
 
     End Sub
 

@@ -384,9 +384,9 @@ Partial Public Class Main
             RemoveHandler StopeLayoutControl_other.DragDrop, AddressOf ProcessCivilProjectData
         End If
 
-        If mxv IsNot Nothing Then
-            RemoveHandler mxv.ItemSelected, AddressOf On_ReportGallery_ItemSelected
-            RemoveHandler mxv.ReportNewOrEditInvoked, AddressOf On_ReportNewOrEditInvoked
+        If myReportGallery IsNot Nothing Then
+            RemoveHandler myReportGallery.ItemSelected, AddressOf On_ReportGallery_ItemSelected
+            RemoveHandler myReportGallery.ReportNewOrEditInvoked, AddressOf On_ReportNewOrEditInvoked
         End If
 
         If scenarioReportGallery IsNot Nothing Then
@@ -404,22 +404,22 @@ Partial Public Class Main
             RemoveHandler ringSetReportGallery.ReportNewOrEditInvoked, AddressOf On_ReportNewOrEditInvoked
         End If
 
-        If mxz IsNot Nothing Then
-            RemoveHandler mxz.ItemSelected, AddressOf OnSetActiveSlotPattern
-            RemoveHandler mxz.ItemNewOrEditInvoked, AddressOf OnItemNewOrEditInvoked
+        If mySlotGallery IsNot Nothing Then
+            RemoveHandler mySlotGallery.ItemSelected, AddressOf OnSetActiveSlotPattern
+            RemoveHandler mySlotGallery.ItemNewOrEditInvoked, AddressOf OnItemNewOrEditInvoked
         End If
 
-        If mya IsNot Nothing Then
-            RemoveHandler mya.ItemNewOrEditInvoked, AddressOf LegendGallery_PropertiesClicked
-            RemoveHandler mya.ItemSelected, AddressOf LegendGallery_ItemClicked
+        If myLegendGallery IsNot Nothing Then
+            RemoveHandler myLegendGallery.ItemNewOrEditInvoked, AddressOf LegendGallery_PropertiesClicked
+            RemoveHandler myLegendGallery.ItemSelected, AddressOf LegendGallery_ItemClicked
         End If
 
-        If myb IsNot Nothing Then
-            RemoveHandler myb.ItemSelected, AddressOf _AegisProjectTreeControl_OreChanged
+        If myOreComboProvider IsNot Nothing Then
+            RemoveHandler myOreComboProvider.ItemSelected, AddressOf _AegisProjectTreeControl_OreChanged
         End If
 
-        If myc IsNot Nothing Then
-            RemoveHandler myc.ItemSelected, AddressOf _AegisProjectTreeControl_HostRockChanged
+        If myHostRockComboProvider IsNot Nothing Then
+            RemoveHandler myHostRockComboProvider.ItemSelected, AddressOf _AegisProjectTreeControl_HostRockChanged
         End If
 
         If mySelectedRingSet IsNot Nothing Then

@@ -252,7 +252,7 @@ Partial Public Class Main
             If Not (Me.mySelectedRing Is value) Then
                 Me.mySelectedRing = value
 
-                Me.mxq.Text = If(Me.mySelectedRing Is Nothing, My.Resources.UI_Strings.str_Hole_Layout_View, String.Format(My.Resources.UI_Strings.str_Hole_Layout_View1, Me.mySelectedRing.Id))
+                Me.myHoleLayoutDockItem.Text = If(Me.mySelectedRing Is Nothing, My.Resources.UI_Strings.str_Hole_Layout_View, String.Format(My.Resources.UI_Strings.str_Hole_Layout_View1, Me.mySelectedRing.Id))
 
                 ' A ring missing from the combo leaves the previous item selected.
                 If Me.mySelectedRing IsNot Nothing Then
@@ -309,9 +309,9 @@ Partial Public Class Main
 
                 Me.mySelectedRingSet = value
 
-                Me.mxs.Text = If(Me.mySelectedRingSet Is Nothing, My.Resources.UI_Strings.str_Stope_Layout_Table, My.Resources.UI_Strings.str_Stope_Layout_Table1 & Me.mySelectedRingSet.ID)
-                Me.mxp.Text = If(Me.mySelectedRingSet Is Nothing, My.Resources.UI_Strings.str_Plan_View, My.Resources.UI_Strings.str_Plan_View1 & Me.mySelectedRingSet.ID)
-                Me.mxo.Text = If(Me.mySelectedRingSet Is Nothing, My.Resources.UI_Strings.str_Long_Section_View, My.Resources.UI_Strings.str_Long_Section_View1 & Me.mySelectedRingSet.ID)
+                Me.myStopeLayoutTableDockItem.Text = If(Me.mySelectedRingSet Is Nothing, My.Resources.UI_Strings.str_Stope_Layout_Table, My.Resources.UI_Strings.str_Stope_Layout_Table1 & Me.mySelectedRingSet.ID)
+                Me.myPlanViewDockItem.Text = If(Me.mySelectedRingSet Is Nothing, My.Resources.UI_Strings.str_Plan_View, My.Resources.UI_Strings.str_Plan_View1 & Me.mySelectedRingSet.ID)
+                Me.myLongSectionDockItem.Text = If(Me.mySelectedRingSet Is Nothing, My.Resources.UI_Strings.str_Long_Section_View, My.Resources.UI_Strings.str_Long_Section_View1 & Me.mySelectedRingSet.ID)
 
                 ' The loop does not stop at the first match, so the last item tagged with the set
                 ' wins. If no item matches a non-null set, the previous selection stays.

@@ -30,9 +30,9 @@ Partial Public Class Main
     Implements IParentForm
     Implements INotifyPropertyChanged
 
-    Private mxv As ReportGalleryBuilder2
-    Private mxz As SlotGalleryBuilder2
-    Private mya As GalleryBuilder2(Of Legend)
+    Private myReportGallery As ReportGalleryBuilder2
+    Private mySlotGallery As SlotGalleryBuilder2
+    Private myLegendGallery As GalleryBuilder2(Of Legend)
 
 
     Private Sub DeleteSlotButtonClick(ByVal sender As Object, ByVal e As EventArgs) Handles deleteSlotButton.Click
@@ -100,7 +100,7 @@ Partial Public Class Main
         isOnLockedLevel = Not myu Is Nothing AndAlso Not myu.ReadOnlyMode
 
         If TypeOf e.Node Is ProjectNode Then
-            reportMenuItem = mxv.BuildMenuItem(CType(e.Menu, ButtonItem).PopupFont, My.Resources.UI_Strings.str_Add_Report, My.Resources.report_open_add_16x16.GetMenuImage(isOnLockedLevel), CType(e.Node, ProjectNode).Project)
+            reportMenuItem = myReportGallery.BuildMenuItem(CType(e.Menu, ButtonItem).PopupFont, My.Resources.UI_Strings.str_Add_Report, My.Resources.report_open_add_16x16.GetMenuImage(isOnLockedLevel), CType(e.Node, ProjectNode).Project)
             reportMenuItem.Enabled = isOnLockedLevel
             e.Menu.SubItems.Add(reportMenuItem)
             e.Node.Expanded = True
@@ -125,7 +125,7 @@ Partial Public Class Main
 
                     If ring.Ring.Slot Is Nothing Then
 
-                        slotAdditionMenu = Me.mxz.BuildMenuItemInContextMenu(CType(e.Menu, ButtonItem).PopupFont, _
+                        slotAdditionMenu = Me.mySlotGallery.BuildMenuItemInContextMenu(CType(e.Menu, ButtonItem).PopupFont, _
                                                                              My.Resources.UI_Strings.str_Add_Slot, _
                                                                              My.Resources.slot_pattern_add_16x16.GetMenuImage(isOnLockedLevel), _
                                                                              ring, _
@@ -172,7 +172,7 @@ Partial Public Class Main
             End If
 
         ElseIf TypeOf e.Node Is BlockModelNode Then
-            parent = mya.BuildMenuItem(CType(e.Menu, ButtonItem).PopupFont, My.Resources.UI_Strings.str_Legend, BitmapExtensions.GetMenuImage(Nothing, isOnLockedLevel), Nothing)
+            parent = myLegendGallery.BuildMenuItem(CType(e.Menu, ButtonItem).PopupFont, My.Resources.UI_Strings.str_Legend, BitmapExtensions.GetMenuImage(Nothing, isOnLockedLevel), Nothing)
             parent.Enabled = isOnLockedLevel
             e.Menu.SubItems.Add(parent)
 
@@ -244,9 +244,9 @@ Partial Public Class Main
 
                 ' The combo box manager may not exist yet; in that case only the field and
                 ' notification are updated.
-                If Not myb Is Nothing Then
+                If Not myOreComboProvider Is Nothing Then
 
-                    myb.PopulateActiveComboBox(myu.ActiveProject.Ore)
+                    myOreComboProvider.PopulateActiveComboBox(myu.ActiveProject.Ore)
                 End If
 
                 OnPropertyChanged("ActiveOre")
@@ -268,9 +268,9 @@ Partial Public Class Main
                     myu.ActiveRepository.Rocks.NonPersistableItems.Add(myu.ActiveProject.HostRock)
                 End If
 
-                If myc IsNot Nothing Then
+                If myHostRockComboProvider IsNot Nothing Then
 
-                    myc.PopulateActiveComboBox(myu.ActiveProject.HostRock)
+                    myHostRockComboProvider.PopulateActiveComboBox(myu.ActiveProject.HostRock)
                 End If
 
                 OnPropertyChanged("ActiveHostRock")
