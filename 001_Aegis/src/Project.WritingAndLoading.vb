@@ -15,19 +15,19 @@ Partial Public Class Project
 
 #Region "Serialization"
 	''' <summary>Nothing to prepare before writing: the fields are written as they stand.</summary>
-	Private Sub awkw()
+	Private Sub PrepareForWrite()
 	End Sub
 
 	''' <summary>The meshes, paths and planes saved with the project are the project's own kinds.</summary>
-	Private Function awly(mesh As CADMesh) As Boolean
+	Private Function IsAegisMesh(mesh As CADMesh) As Boolean
 		Return TypeOf mesh Is AegisMesh
 	End Function
 
-	Private Function awli(path As CADLinearPath) As Boolean
+	Private Function IsAegisPath(path As CADLinearPath) As Boolean
 		Return TypeOf path Is AegisPath
 	End Function
 
-	Private Function awlz(plane As CADPlane) As Boolean
+	Private Function IsAegisPlane(plane As CADPlane) As Boolean
 		Return TypeOf plane Is AegisPlane
 	End Function
 
@@ -49,7 +49,7 @@ Partial Public Class Project
 	Public Sub WriteToStream(outputStream As Stream, saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
 		Dim bw As BinaryWriter
 
-		awkw()
+		PrepareForWrite()
 		bw = New BinaryWriter(outputStream)
 		Dim versionToWriteInteger As Integer
 		Try
@@ -83,7 +83,7 @@ Partial Public Class Project
 		'
 		'WRITE CAD MESHES
 		'
-		Dim meshArray = _CADMeshes.Where(AddressOf awly).ToArray()
+		Dim meshArray = _CADMeshes.Where(AddressOf IsAegisMesh).ToArray()
 
 		bw.Write(meshArray.Count())
 
@@ -181,7 +181,7 @@ Partial Public Class Project
 		' Written as -1 when _DefaultStopeOutline is Nothing or is not among the saved meshes.
 		bw.Write(If(_DefaultStopeOutline Is Nothing, -1, Array.IndexOf(meshArray, _DefaultStopeOutline)))
 
-		Dim basedepthArray = _CADPaths.Where(AddressOf awli).ToArray()
+		Dim basedepthArray = _CADPaths.Where(AddressOf IsAegisPath).ToArray()
 
 		bw.Write(basedepthArray.Count())
 
@@ -311,7 +311,7 @@ Partial Public Class Project
 			report.Write(outputStream, saveAsReleaseVersion)
 		Next
 
-		Dim planeArray = _CADPlanes.Where(AddressOf awlz).ToArray()
+		Dim planeArray = _CADPlanes.Where(AddressOf IsAegisPlane).ToArray()
 
 		bw.Write(planeArray.Count())
 
