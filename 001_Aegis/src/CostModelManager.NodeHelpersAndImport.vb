@@ -8,7 +8,7 @@ Imports System.IO
 Partial Public Class CostModelManager
     Inherits ChildFormSuperClass
 
-    Private ajzp As String
+    Private _currencyCharacterKey As String
 
     Private Sub cmi_import_Click(sender As Object, e As EventArgs) Handles cmi_import.Click
 
@@ -130,7 +130,7 @@ Partial Public Class CostModelManager
         ' in keeps its own.
         If costModelObj Is Nothing Then
             item.CostModelItem.CurrencySymbol =
-                DictionaryHelpers.RetrieveValueFromDictionary(Of String)(_global.StringMap, ajzp, GlobalSettings.CurrencyCharacterStatic)
+                DictionaryHelpers.RetrieveValueFromDictionary(Of String)(_global.StringMap, _currencyCharacterKey, GlobalSettings.CurrencyCharacterStatic)
         End If
 
 

@@ -59,7 +59,7 @@ Partial Public Class CostModelManager
         MyBase.New(globalSettings)
         InitializeComponent()
         _CurrencyString = GlobalSettings.CURRENCY_CHARACTER_PROPERTY_IDENTIFIER
-        ajzp = GlobalSettings.CURRENCY_CHARACTER_PROPERTY_IDENTIFIER
+        _currencyCharacterKey = GlobalSettings.CURRENCY_CHARACTER_PROPERTY_IDENTIFIER
         SetupTree()
         CreateFilesFromFolder(ProjectConstants.CostModelsPath, costModelsNode)
         costModelsNode.Expand()
