@@ -30,8 +30,8 @@ Partial Public Class CostModelManager
         Dim fs As New DotNetBar.ElementStyle(ProjectConstants.UserInterface)
         ' FromArgb with three values sets red, green and blue with full opacity, and each value
         ' must fit in 0 to 255 for the Byte casts to succeed.
-        fs.BackColor = System.Drawing.Color.FromArgb(CType(CType(173, Byte), Integer), CType(CType(173, Byte), Integer), CType(CType(173, Byte), Integer))
-        fs.BackColor2 = System.Drawing.Color.FromArgb(CType(CType(173, Byte), Integer), CType(CType(173, Byte), Integer), CType(CType(173, Byte), Integer))
+        fs.BackColor = System.Drawing.Color.FromArgb(173, 173, 173)
+        fs.BackColor2 = System.Drawing.Color.FromArgb(173, 173, 173)
         ' BackColor2 equals BackColor, so the gradient angle has no visible effect and the fill
         ' stays a flat grey.
         fs.BackColorGradientAngle = 90
@@ -51,8 +51,8 @@ Partial Public Class CostModelManager
         fs.TextColor = System.Drawing.Color.Black
 
         Dim es As New DotNetBar.ElementStyle(ProjectConstants.UserInterface)
-        es.BackColor = System.Drawing.Color.FromArgb(CType(CType(205, Byte), Integer), CType(CType(236, Byte), Integer), CType(CType(240, Byte), Integer))
-        es.BackColor2 = System.Drawing.Color.FromArgb(CType(CType(205, Byte), Integer), CType(CType(236, Byte), Integer), CType(CType(240, Byte), Integer))
+        es.BackColor = System.Drawing.Color.FromArgb(205, 236, 240)
+        es.BackColor2 = System.Drawing.Color.FromArgb(205, 236, 240)
         es.BackColorGradientAngle = 90
         es.BorderBottomWidth = 1
         es.BorderColor = System.Drawing.Color.DarkGray
