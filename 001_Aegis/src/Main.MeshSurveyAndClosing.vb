@@ -68,7 +68,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub StateManager_StateEnded(a As UIState)
+    Private Sub StateManager_StateEnded(endedState As UIState)
         MeshMergeButton.Checked = False
         Visible = True
         ' The handler removes itself first, so each merge start adds exactly one handler and
@@ -135,7 +135,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub StateManager_StateEnded_ClosedBoundaries(a As UIState)
+    Private Sub StateManager_StateEnded_ClosedBoundaries(endedState As UIState)
         Dim closedMesh As AegisMesh
         MeshCloseButton.Checked = False
         Visible = True

@@ -312,7 +312,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Public Shared Sub OpenBinaryReportInEditor(bn As BinaryReport, gs As GlobalSettings, s As Scenario, rs As RingSet, b As Blast, parent As Form)
+    Public Shared Sub OpenBinaryReportInEditor(bn As BinaryReport, gs As GlobalSettings, scenario As Scenario, rs As RingSet, blast As Blast, parent As Form)
         ' The editor opens only if the project has no null database products. Otherwise the
         ' check's description is shown and nothing opens.
         Dim operation_result = ProjectHealthChecks.CheckForNullDatabaseProducts(gs.ActiveProject)
@@ -324,7 +324,7 @@ Partial Public Class Main
 
         ' Both objects are disposed once the modal editor closes, the editor before the report.
         Using rp As Report = bn.RehydrateReport()
-            Using ed As ReportEditor = New ReportEditor(gs, s, rs, b, rp, bn)
+            Using ed As ReportEditor = New ReportEditor(gs, scenario, rs, blast, rp, bn)
                 ed.ShowDialog(parent)
             End Using
         End Using
