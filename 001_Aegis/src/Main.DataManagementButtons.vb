@@ -57,7 +57,7 @@ Partial Public Class Main
     Private Sub Mine_DatabaseButton_Click(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles MineDatabaseButton.Click
         Dim ore As DBAdmin.MainForm
         ore = New DBAdmin.MainForm(myu, myu.ActiveRepository, DBAdmin.MainForm.GridToDisplay.Mine, myu.ActiveProject.Mine)
-        AddHandler ore.FormClosed, AddressOf Me.HANGING_wall_rock_Populate3
+        AddHandler ore.FormClosed, AddressOf Me.PopulateRockComboBoxes
         ShowChildForm(ore)
     End Sub
 
@@ -66,7 +66,7 @@ Partial Public Class Main
         ' The Rock grid also serves host rock; ore and host rock are told apart by the preselected
         ' object and the close handler.
         ore = New DBAdmin.MainForm(myu, myu.ActiveRepository, DBAdmin.MainForm.GridToDisplay.Rock, myu.ActiveProject.Ore)
-        AddHandler ore.FormClosed, AddressOf Me.HANGING_wall_rock_Populate3
+        AddHandler ore.FormClosed, AddressOf Me.PopulateRockComboBoxes
         ShowChildForm(ore)
     End Sub
 
@@ -75,7 +75,7 @@ Partial Public Class Main
         ' Same Rock grid as ore, preselected with the host rock and closed through its own
         ' handler.
         Rock = New DBAdmin.MainForm(myu, myu.ActiveRepository, DBAdmin.MainForm.GridToDisplay.Rock, myu.ActiveProject.HostRock)
-        AddHandler Rock.FormClosed, AddressOf Me.HANGING_wall_rock_Populate3
+        AddHandler Rock.FormClosed, AddressOf Me.PopulateRockComboBoxes
         ShowChildForm(Rock)
     End Sub
 
@@ -88,7 +88,7 @@ Partial Public Class Main
             oExpl = myu.ActiveProject.LoadingParameters.Explosive
         End If
         ore = New DBAdmin.MainForm(myu, myu.ActiveRepository, DBAdmin.MainForm.GridToDisplay.Explosive, oExpl)
-        AddHandler ore.FormClosed, AddressOf Me.HANGING_wall_rock_Populate3
+        AddHandler ore.FormClosed, AddressOf Me.PopulateRockComboBoxes
         ShowChildForm(ore)
     End Sub
 
@@ -96,7 +96,7 @@ Partial Public Class Main
         Dim Supplier As DBAdmin.MainForm
         'Should open form with no details ? 
         Supplier = New DBAdmin.MainForm(myu, myu.ActiveRepository, DBAdmin.MainForm.GridToDisplay.Supplier, Nothing)
-        AddHandler Supplier.FormClosed, AddressOf Me.HANGING_wall_rock_Populate3
+        AddHandler Supplier.FormClosed, AddressOf Me.PopulateRockComboBoxes
         ShowChildForm(Supplier)
     End Sub
 
@@ -109,7 +109,7 @@ Partial Public Class Main
             Primer = myu.ActiveProject.PrimingParameters.Primer
         End If
         Primertype = New DBAdmin.MainForm(myu, myu.ActiveRepository, DBAdmin.MainForm.GridToDisplay.primer, Primer)
-        AddHandler Primertype.FormClosed, AddressOf Me.HANGING_wall_rock_Populate3
+        AddHandler Primertype.FormClosed, AddressOf Me.PopulateRockComboBoxes
         ShowChildForm(Primertype)
     End Sub
 
@@ -124,7 +124,7 @@ Partial Public Class Main
             End If
         End If
         DetonatorType = New DBAdmin.MainForm(myu, myu.ActiveRepository, DBAdmin.MainForm.GridToDisplay.detonator, Detonator)
-        AddHandler DetonatorType.FormClosed, AddressOf Me.HANGING_wall_rock_Populate3
+        AddHandler DetonatorType.FormClosed, AddressOf Me.PopulateRockComboBoxes
         ShowChildForm(DetonatorType)
     End Sub
 
@@ -143,7 +143,7 @@ Partial Public Class Main
         End If
 
         DrillRigType = New DBAdmin.MainForm(myu, myu.ActiveRepository, DBAdmin.MainForm.GridToDisplay.drill_rig, Drill)
-        AddHandler DrillRigType.FormClosed, AddressOf Me.HANGING_wall_rock_Populate3
+        AddHandler DrillRigType.FormClosed, AddressOf Me.PopulateRockComboBoxes
         ShowChildForm(DrillRigType)
     End Sub
 
@@ -153,7 +153,7 @@ Partial Public Class Main
 
 #Region "Populates the Tool Ribbon Bar combo boxes"
 
-    Private Sub HANGING_wall_rock_Populate3()
+    Private Sub PopulateRockComboBoxes()
         ' Each manager is checked on its own; myOreComboProvider is filled from the ore and myHostRockComboProvider from the host
         ' rock.
         If myOreComboProvider IsNot Nothing Then
