@@ -79,7 +79,7 @@ Partial Public Class CADViewportControl
     End Sub
 
     Private Sub HandleMouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles CADViewport.MouseDown
-        _isDisplayBaseUnits = (e.Button = MouseButtons.Right)
+        _rightButtonDown = (e.Button = MouseButtons.Right)
     End Sub
 
     Private Sub HandleMouseUp(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles CADViewport.MouseUp

@@ -51,12 +51,12 @@ Partial Public Class CADViewportControl
                 CADViewport.ActionMode = CType(10, actionType)
             Else
                 CADViewport.ActionMode = actionType.None
-                ' Leaving selection mode restores Measuring from _isLocked rather than simply
+                ' Leaving selection mode restores Measuring from _isMeasuring rather than simply
                 ' switching it off.
-                Measuring = _isLocked
+                Measuring = _isMeasuring
             End If
             CADViewport.Invalidate()
-            _isDrawingEnabled = value
+            _selectionModeEnabled = value
 
         End Set
     End Property
@@ -314,8 +314,8 @@ Partial Public Class CADViewportControl
         Me._contextMenu.Items.Add(Me.PanModeMenuItem)
         Me._measureMenuItem = New ToolStripMenuItem(Resources2.str_Measure, Nothing, AddressOf Me.OnMeasureClick)
         Me._contextMenu.Items.Add(Me._measureMenuItem)
-        Me._rotateMenuItem = New ToolStripMenuItem(Resources2.str_Zoom_Fit, Nothing, AddressOf Me.OnZoomFitClick)
-        Me._contextMenu.Items.Add(Me._rotateMenuItem)
+        Me._zoomFitMenuItem = New ToolStripMenuItem(Resources2.str_Zoom_Fit, Nothing, AddressOf Me.OnZoomFitClick)
+        Me._contextMenu.Items.Add(Me._zoomFitMenuItem)
         Me._changeColorMenuItem = New ToolStripMenuItem(Resources2.str_Change_Viewport_Color, Nothing, AddressOf Me.OnPickColorClick)
         Me._contextMenu.Items.Add(Me._changeColorMenuItem)
         Me.RenderingQualityMenu = New ToolStripMenuItem(Resources2.str_Render_Quality)

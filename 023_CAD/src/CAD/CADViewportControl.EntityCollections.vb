@@ -15,7 +15,7 @@ Partial Public Class CADViewportControl
         If x.OldItems IsNot Nothing Then
             For Each mesh As CADMesh In x.OldItems
                 CADViewport.Entities.Remove(mesh.BlockReference)
-                If GetSectionViewEnabled() Or _forceUpdate Then
+                If GetSectionViewEnabled() Or _workingPlaneLocked Then
                     ' Walk backwards so RemoveAt(i) does not shift the entries still to be
                     ' visited.
                     For i As Integer = _linearPaths.Count - 1 To 0 Step -1
@@ -56,10 +56,10 @@ Partial Public Class CADViewportControl
     Private Sub OnMeshElementPropertyChanged(e As Object, x As ObservableCollectionWithElementPropertyChanged(Of CADMesh).ElementPropertyChangedEventArgs)
         Select Case x.PropertyName
             Case "VisibleOnCanvasChangedNotifiesSnapys"
-                _isNavigating = True
+                _regenPending = True
             Case NameOf(CADMesh.Visible)
                 ' Only hiding sets the flag. Showing a mesh again just redraws.
-                If Not x.Element.Visible Then _isNavigating = True
+                If Not x.Element.Visible Then _regenPending = True
             ' Rotation needs no extra state. The Invalidate below is enough.
             Case "Rotation"
         End Select
@@ -73,7 +73,7 @@ Partial Public Class CADViewportControl
     Private Sub OnMeshesReset(e As Object, x As EventArgs)
         For Each mesh As CADMesh In _meshes
             CADViewport.Entities.Remove(mesh.BlockReference)
-            If GetSectionViewEnabled() Or _forceUpdate Then
+            If GetSectionViewEnabled() Or _workingPlaneLocked Then
                 For i As Integer = _linearPaths.Count - 1 To 0 Step -1
                     Dim Entity As LinearPath = _linearPaths(i)
                     If TypeOf (Entity.EntityData) Is CADMesh AndAlso CType(Entity.EntityData, CADMesh) Is mesh Then
@@ -160,7 +160,7 @@ Partial Public Class CADViewportControl
     Private Sub OnPathElementPropertyChanged(e As Object, x As ObservableCollectionWithElementPropertyChanged(Of CADLinearPath).ElementPropertyChangedEventArgs)
         Select Case x.PropertyName
             Case "VisibleOnCanvasChangedNotifiesSnapys"
-                _isNavigating = True
+                _regenPending = True
             ' The name "Rotation" matches a path property of that name.
             Case "Rotation"
         End Select
@@ -232,7 +232,7 @@ Partial Public Class CADViewportControl
     Private Sub OnPlaneElementPropertyChanged(e As Object, x As ObservableCollectionWithElementPropertyChanged(Of CADPlane).ElementPropertyChangedEventArgs)
         Select Case x.PropertyName
             Case "VisibleOnCanvasChangedNotifiesSnapys"
-                _isNavigating = True
+                _regenPending = True
         End Select
         CADViewport.Invalidate()
     End Sub
@@ -243,33 +243,33 @@ Partial Public Class CADViewportControl
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property CADEntities As ObservableCollectionWithElementPropertyChanged(Of CADEntity)
         Get
-            Return _entities2
+            Return _cadEntityCollection
         End Get
         Set(value As ObservableCollectionWithElementPropertyChanged(Of CADEntity))
             ' Same instance: skip, so entities are not added twice and handlers are not hooked
             ' twice.
-            If _entities2 Is value Then Exit Property
-            If _entities2 IsNot Nothing Then
-                For Each Entity In _entities2
+            If _cadEntityCollection Is value Then Exit Property
+            If _cadEntityCollection IsNot Nothing Then
+                For Each Entity In _cadEntityCollection
                     CADViewport.Entities.Remove(Entity.BlockReference)
                     Entity.disposeDevDeptEntity(CADViewport)
                 Next
-                RemoveHandler _entities2.CollectionChanged, AddressOf OnEntitiesChanged
-                RemoveHandler _entities2.NotifyCollectionAboutToBeReset, AddressOf OnEntitiesReset
-                RemoveHandler _entities2.ElementPropertyChanged, AddressOf OnEntityElementPropertyChanged
+                RemoveHandler _cadEntityCollection.CollectionChanged, AddressOf OnEntitiesChanged
+                RemoveHandler _cadEntityCollection.NotifyCollectionAboutToBeReset, AddressOf OnEntitiesReset
+                RemoveHandler _cadEntityCollection.ElementPropertyChanged, AddressOf OnEntityElementPropertyChanged
             End If
 
-            _entities2 = value
+            _cadEntityCollection = value
 
-            If _entities2 IsNot Nothing Then
+            If _cadEntityCollection IsNot Nothing Then
 
-                AddHandler _entities2.CollectionChanged, AddressOf OnEntitiesChanged
-                AddHandler _entities2.NotifyCollectionAboutToBeReset, AddressOf OnEntitiesReset
-                AddHandler _entities2.ElementPropertyChanged, AddressOf OnEntityElementPropertyChanged
+                AddHandler _cadEntityCollection.CollectionChanged, AddressOf OnEntitiesChanged
+                AddHandler _cadEntityCollection.NotifyCollectionAboutToBeReset, AddressOf OnEntitiesReset
+                AddHandler _cadEntityCollection.ElementPropertyChanged, AddressOf OnEntityElementPropertyChanged
 
                 ' Items already in the new collection are added here, since CollectionChanged only
                 ' reports later changes.
-                For Each Entity In _entities2
+                For Each Entity In _cadEntityCollection
                     CADViewport.Entities.Add(Entity.devDeptEntity(CADViewport))
                 Next
                 ZoomFit()

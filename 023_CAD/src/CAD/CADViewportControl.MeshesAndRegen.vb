@@ -21,9 +21,9 @@ Partial Public Class CADViewportControl
 
 	Private Sub RegenerateEntities(sender As Object, e As EventArgs) Handles CADViewport.AboutToDraw
 
-		If _cadEntities.Count > 0 Then
+		If _invalidatedEntities.Count > 0 Then
 
-			For Each entity As CADEntity In _cadEntities
+			For Each entity As CADEntity In _invalidatedEntities
 				If entity.Invalidated Then
 					' The old reference is removed before disposing, so the viewport never holds a
 					' disposed entity.
@@ -41,14 +41,14 @@ Partial Public Class CADViewportControl
 			Next
 			' Every queued entity is dropped after one pass, so any later change must be queued
 			' again.
-			_cadEntities.Clear()
+			_invalidatedEntities.Clear()
 		End If
 
 		' Regen and the bounding box update run at most once per tick after navigation.
-		If _isNavigating Then
+		If _regenPending Then
 			CADViewport.Entities.Regen()
 			CADViewport.Entities.UpdateBoundingBox()
-			_isNavigating = False
+			_regenPending = False
 		End If
 	End Sub
 
@@ -113,7 +113,7 @@ Partial Public Class CADViewportControl
 		End If
 
 		' Section outlines are collected when section view is on or an update is forced.
-		If GetSectionViewEnabled() OrElse _forceUpdate Then
+		If GetSectionViewEnabled() OrElse _workingPlaneLocked Then
 			For Each p As LinearPath In newMesh.section(CADViewport.workingPlane)
 				_linearPaths.Add(p)
 			Next

@@ -28,7 +28,7 @@ Partial Public Class CADViewportControl
         If x.OldItems IsNot Nothing Then
             ' Each removed entity is taken out of the scene before it is disposed.
             For Each CADEntity As CADEntity In x.OldItems
-                _cadEntities.Remove(CADEntity)
+                _invalidatedEntities.Remove(CADEntity)
                 CADViewport.Entities.Remove(CADEntity.BlockReference)
                 CADEntity.disposeDevDeptEntity(CADViewport)
             Next
@@ -39,7 +39,7 @@ Partial Public Class CADViewportControl
 
             For Each CADEntity As CADEntity In x.NewItems
                 ' Invalidated is cleared when an entity is added. Later property changes put it
-                ' back into _cadEntities only if it has been invalidated again.
+                ' back into _invalidatedEntities only if it has been invalidated again.
                 CADEntity.Invalidated = False
                 ' Both branches add the entity. In section view, the section is applied after the
                 ' entity is already in the scene.
@@ -53,7 +53,7 @@ Partial Public Class CADViewportControl
 
 
             'If the Overlay container was empty and now it is filled with one or more elements: that probably means, the first Overlay generation
-            If x.NewItems.Count = _entities2.Count And _meshes.Count = 0 Then
+            If x.NewItems.Count = _cadEntityCollection.Count And _meshes.Count = 0 Then
                 ZoomFit()
             End If
         End If
@@ -63,11 +63,11 @@ Partial Public Class CADViewportControl
     End Sub
 
     ''' <summary>
-    ''' A reset walks _entities2 as it is when the event is raised. _cadEntities is not cleared
-    ''' here.
+    ''' A reset walks _cadEntityCollection as it is when the event is raised. _invalidatedEntities is
+    ''' not cleared here.
     ''' </summary>
     Private Sub OnEntitiesReset(e As Object, x As EventArgs)
-        For Each CADEntity As CADEntity In _entities2
+        For Each CADEntity As CADEntity In _cadEntityCollection
             CADViewport.Entities.Remove(CADEntity.BlockReference)
             CADEntity.disposeDevDeptEntity(CADViewport)
         Next
@@ -78,12 +78,12 @@ Partial Public Class CADViewportControl
 
         ' Changes to any other property name are ignored.
         If x.PropertyName = Features.StringLookup.sn(200) Then
-            _isNavigating = True
+            _regenPending = True
             CADViewport.Invalidate()
         ElseIf x.PropertyName = Features.StringLookup.sn(188) Then
             'Update only if the element was "invalidated"
             If x.Element.Invalidated Then
-                _cadEntities.Add(x.Element)
+                _invalidatedEntities.Add(x.Element)
                 CADViewport.Invalidate()
             End If
         End If
@@ -148,34 +148,32 @@ Partial Public Class CADViewportControl
     <Browsable(False)>
     Public Property WorkingPlaneLocked As Boolean
         Get
-            ' WorkingPlaneLocked is stored in _forceUpdate, so the code that tests _forceUpdate is
-            ' testing the lock state.
-            Return _forceUpdate
+            Return _workingPlaneLocked
         End Get
         Set(ByVal value As Boolean)
 
-            If _forceUpdate = value Then Exit Property
-            _forceUpdate = value
+            If _workingPlaneLocked = value Then Exit Property
+            _workingPlaneLocked = value
 
             ' Unlocking turns off measuring and section view before the triad and bounding box are
             ' removed. Turning section view off puts the meshes back into the scene and removes
             ' the sections from the entities.
-            If Not _forceUpdate Then
+            If Not _workingPlaneLocked Then
                 Me.Measuring = False
-                Me._planeToolButtonSecondary.Visible = False
+                Me._sectionViewButton.Visible = False
                 Me._measureButton.Visible = False
                 Me.SectionView = False
                 CADViewport.Entities.Remove(_blockReference)
-                If _boundingBoxEntity IsNot Nothing Then
-                    CADViewport.Entities.Remove(_boundingBoxEntity)
+                If _workingPlaneEntity IsNot Nothing Then
+                    CADViewport.Entities.Remove(_workingPlaneEntity)
                 End If
-                _boundingBoxEntity = Nothing
+                _workingPlaneEntity = Nothing
 
                 UpdateWorkingPlane()
 
             Else
                 ' Enabling working plane locking
-                Me._planeToolButtonSecondary.Visible = True
+                Me._sectionViewButton.Visible = True
                 Me._measureButton.Visible = True
 
                 Me._measureMenuItem.Enabled = True
@@ -202,15 +200,15 @@ Partial Public Class CADViewportControl
     End Property
 
     ''' <summary>
-    ''' The section view state is stored in _isUpdating. SectionView and the other callers read and
-    ''' write it only through these two accessors.
+    ''' SectionView and the other callers read and write _sectionViewEnabled only through these two
+    ''' accessors.
     ''' </summary>
     Private Function GetSectionViewEnabled() As Boolean
-        Return _isUpdating
+        Return _sectionViewEnabled
     End Function
 
     Private Sub SetSectionViewEnabled(value As Boolean)
-        _isUpdating = value
+        _sectionViewEnabled = value
     End Sub
 
     ''' <summary>
@@ -254,17 +252,17 @@ Partial Public Class CADViewportControl
                     RebuildSections()
                 End If
 
-                If _boundingBoxEntity IsNot Nothing Then
-                    CADViewport.Entities.Remove(_boundingBoxEntity)
+                If _workingPlaneEntity IsNot Nothing Then
+                    CADViewport.Entities.Remove(_workingPlaneEntity)
                 End If
 
                 Dim me21 As CADEntity
-                For Each me21 In _entities2
+                For Each me21 In _cadEntityCollection
                     me21.ApplySection(CADViewport)
                 Next
 
             Else
-                If _forceUpdate Then
+                If _workingPlaneLocked Then
                     RefreshWorkingPlaneEntity()
                 End If
                 ' Remove triad block reference
@@ -278,7 +276,7 @@ Partial Public Class CADViewportControl
                     Next
 
                     Dim me20 As CADEntity
-                    For Each me20 In _entities2
+                    For Each me20 In _cadEntityCollection
                         me20.unSection(CADViewport)
                     Next
 
@@ -331,7 +329,7 @@ Partial Public Class CADViewportControl
                 CADViewport.Entities.Remove(_blockReference)
                 RebuildSections()
 
-                For Each c As CADEntity In _entities2
+                For Each c As CADEntity In _cadEntityCollection
                     c.ApplySection(CADViewport)
                 Next
 
@@ -397,11 +395,10 @@ Partial Public Class CADViewportControl
                 Me.CADViewport.ActionMode = actionType.None
             Else
                 'Restore the selection mode
-                Me.SelectionMode = _isDrawingEnabled
+                Me.SelectionMode = _selectionModeEnabled
             End If
 
-            ' _isLocked tracks the measuring state, not the working plane lock.
-            _isLocked = value
+            _isMeasuring = value
 
             ' The context menu is detached while measuring and reattached when measuring ends.
             Me.CADViewport.ContextMenuStrip = If(value, Nothing, Me._contextMenu)
@@ -441,7 +438,7 @@ Partial Public Class CADViewportControl
             Me._planeOrigin = New Point3D(value.ToDoubles())
             ' The working plane follows the rotation origin only while it is unlocked. While it is
             ' locked, only the stored origin changes.
-            If Not _forceUpdate Then
+            If Not _workingPlaneLocked Then
                 UpdateWorkingPlane()
             End If
         End Set

@@ -186,8 +186,8 @@ Partial Public Class CADViewportControl
             SelectionMode = False
             Measuring = False
         Else
-            SelectionMode = _isDrawingEnabled
-            Measuring = _isLocked
+            SelectionMode = _selectionModeEnabled
+            Measuring = _isMeasuring
         End If
 
         ' Each menu item is checked only while its own button is pushed. A click on any other
@@ -209,8 +209,8 @@ Partial Public Class CADViewportControl
 
         Dim selectionChangedHandler As SelectionChangedEventHandler = SelectionChangedEvent
         If selectionChangedHandler IsNot Nothing Then
-            ' The event carries Right when _isDisplayBaseUnits is set, and Left otherwise.
-            selectionChangedHandler.Invoke(sender, New SelectionChangedEventArgs(If(_isDisplayBaseUnits, MouseButtons.Right, MouseButtons.Left)))
+            ' The event carries Right when _rightButtonDown is set, and Left otherwise.
+            selectionChangedHandler.Invoke(sender, New SelectionChangedEventArgs(If(_rightButtonDown, MouseButtons.Right, MouseButtons.Left)))
         End If
     End Sub
 
@@ -305,10 +305,10 @@ Partial Public Class CADViewportControl
         CADViewport.PlanarShadowOpacity = 1.0
 
         _measureButton = New devDept.Eyeshot.ToolBarButton(ResourceImages.B_W_ruler, Resources2.str_Measure, Resources2.str_Invoke_Measureing_Tool, devDept.Eyeshot.ToolBarButton.styleType.ToggleButton, True)
-        _planeToolButtonSecondary = New devDept.Eyeshot.ToolBarButton(ResourceImages.B_W_Section_View_32x32, Resources2.str_Section_View, Resources2.str_Toggle_Section_View, devDept.Eyeshot.ToolBarButton.styleType.ToggleButton, True)
+        _sectionViewButton = New devDept.Eyeshot.ToolBarButton(ResourceImages.B_W_Section_View_32x32, Resources2.str_Section_View, Resources2.str_Toggle_Section_View, devDept.Eyeshot.ToolBarButton.styleType.ToggleButton, True)
         _toolBar = New devDept.Eyeshot.ToolBar(devDept.Eyeshot.ToolBar.positionType.HorizontalTopRight, True, New devDept.Eyeshot.ToolBarButton() {
             _measureButton,
-            _planeToolButtonSecondary,
+            _sectionViewButton,
             New devDept.Eyeshot.ToolBarButton(Nothing, Resources2.str_Pan, Resources2.str_Pan, devDept.Eyeshot.ToolBarButton.styleType.ToggleButton, True),
             New devDept.Eyeshot.ToolBarButton(Nothing, Resources2.str_Rotate, Resources2.str_Rotate, devDept.Eyeshot.ToolBarButton.styleType.ToggleButton, True)
         })
@@ -337,7 +337,7 @@ Partial Public Class CADViewportControl
     End Function
 
     ''' <summary>
-    ''' Moves the camera to look along the plane's negated AxisZ. While _forceUpdate is set, the
+    ''' Moves the camera to look along the plane's negated AxisZ. While _workingPlaneLocked is set, the
     ''' camera still moves but the working plane is left unchanged. When setOrigin is False, Nothing
     ''' is passed as the origin, and every setView call passes False.
     ''' </summary>
@@ -351,7 +351,7 @@ Partial Public Class CADViewportControl
             origin = pl.Origin
         End If
 
-        If Not _forceUpdate Then
+        If Not _workingPlaneLocked Then
             CADViewport.workingPlane = pl
         End If
 
@@ -376,8 +376,8 @@ Partial Public Class CADViewportControl
     End Sub
 
     Public Sub getRotationOriginFromBoundingBox()
-        If _boundingBoxEntity IsNot Nothing Then
-            CADViewport.Entities.Remove(_boundingBoxEntity)
+        If _workingPlaneEntity IsNot Nothing Then
+            CADViewport.Entities.Remove(_workingPlaneEntity)
         End If
 
         ' The helper box is removed first so that it does not count in the extents it is rebuilt
@@ -386,8 +386,8 @@ Partial Public Class CADViewportControl
         CADViewport.Entities.UpdateBoundingBox()
         _planeOrigin = 0.5 * CADViewport.Entities.BoxMax + 0.5 * CADViewport.Entities.BoxMin
 
-        If _boundingBoxEntity IsNot Nothing Then
-            CADViewport.Entities.Add(_boundingBoxEntity)
+        If _workingPlaneEntity IsNot Nothing Then
+            CADViewport.Entities.Add(_workingPlaneEntity)
         End If
     End Sub
 

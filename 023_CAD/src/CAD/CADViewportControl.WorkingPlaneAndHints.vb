@@ -26,13 +26,13 @@ Partial Public Class CADViewportControl
 	Private Sub RefreshWorkingPlaneEntity()
 		' The previous quad is removed before the bounds are recomputed, so it does not count
 		' toward the new extents and the plane does not grow on each refresh.
-		If _boundingBoxEntity IsNot Nothing Then
-			CADViewport.Entities.Remove(_boundingBoxEntity)
+		If _workingPlaneEntity IsNot Nothing Then
+			CADViewport.Entities.Remove(_workingPlaneEntity)
 		End If
-		_boundingBoxEntity = CreateWorkingPlaneEntity(CADViewport.workingPlane)
+		_workingPlaneEntity = CreateWorkingPlaneEntity(CADViewport.workingPlane)
 		' The plane is not selectable, so point and box picks cannot grab it.
-		_boundingBoxEntity.Selectable = False
-		CADViewport.Entities.Add(_boundingBoxEntity)
+		_workingPlaneEntity.Selectable = False
+		CADViewport.Entities.Add(_workingPlaneEntity)
 	End Sub
 
 	Private Function CreateWorkingPlaneEntity(p As Plane) As Quads.LicensedQuad

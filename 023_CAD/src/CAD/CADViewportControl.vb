@@ -34,9 +34,9 @@ Partial Public Class CADViewportControl
     ''' </summary>
     Private _menuItemsByKey As Dictionary(Of String, MenuItem)
     ''' <summary>
-    ''' The bounding box entity
+    ''' The working plane quad
     ''' </summary>
-    Private _boundingBoxEntity As devDept.Eyeshot.Entities.Entity
+    Private _workingPlaneEntity As devDept.Eyeshot.Entities.Entity
     ''' <summary>
     ''' The linear paths
     ''' </summary>
@@ -62,13 +62,13 @@ Partial Public Class CADViewportControl
     ''' </summary>
     Private _cursorPoint As Point3
     ''' <summary>
-    ''' Whether drawing is enabled
+    ''' Whether selection mode is on
     ''' </summary>
-    Private _isDrawingEnabled As Boolean
+    Private _selectionModeEnabled As Boolean
     ''' <summary>
-    ''' Whether the view is locked
+    ''' Whether measuring is on
     ''' </summary>
-    Private _isLocked As Boolean
+    Private _isMeasuring As Boolean
     ''' <summary>
     ''' The zoom mode menu item
     ''' </summary>
@@ -82,9 +82,9 @@ Partial Public Class CADViewportControl
     ''' </summary>
     Private _measureMenuItem As ToolStripMenuItem
     ''' <summary>
-    ''' The rotate menu item
+    ''' The zoom fit menu item
     ''' </summary>
-    Private _rotateMenuItem As ToolStripMenuItem
+    Private _zoomFitMenuItem As ToolStripMenuItem
     ''' <summary>
     ''' The change color menu item
     ''' </summary>
@@ -118,21 +118,21 @@ Partial Public Class CADViewportControl
     ''' </summary>
     Private _toolBar As devDept.Eyeshot.ToolBar
     ''' <summary>
-    ''' The CAD entities
+    ''' The invalidated CAD entities, regenerated before the next draw
     ''' </summary>
-    Private _cadEntities As List(Of CADEntity)
+    Private _invalidatedEntities As List(Of CADEntity)
     ''' <summary>
-    ''' Whether navigation is in progress
+    ''' Whether the scene is regenerated before the next draw
     ''' </summary>
-    Private _isNavigating As Boolean
+    Private _regenPending As Boolean
     ''' <summary>
     ''' The measure button
     ''' </summary>
     Private _measureButton As devDept.Eyeshot.ToolBarButton
     ''' <summary>
-    ''' The secondary plane tool button
+    ''' The section view tool button
     ''' </summary>
-    Private _planeToolButtonSecondary As devDept.Eyeshot.ToolBarButton
+    Private _sectionViewButton As devDept.Eyeshot.ToolBarButton
 
     ''' <summary>
     ''' The CAD meshes
@@ -155,17 +155,17 @@ Partial Public Class CADViewportControl
     ''' <summary>
     ''' The CAD entity collection
     ''' </summary>
-    Private _entities2 As ObservableCollectionWithElementPropertyChanged(Of CADEntity)
+    Private _cadEntityCollection As ObservableCollectionWithElementPropertyChanged(Of CADEntity)
 
     ''' <summary>
-    ''' Whether an update is forced
+    ''' Whether the working plane is locked
     ''' </summary>
-    Private _forceUpdate As Boolean
+    Private _workingPlaneLocked As Boolean
 
     ''' <summary>
-    ''' Whether an update is in progress
+    ''' Whether section view is on
     ''' </summary>
-    Private _isUpdating As Boolean
+    Private _sectionViewEnabled As Boolean
 
     ''' <summary>
     ''' The plane origin
@@ -230,9 +230,9 @@ Partial Public Class CADViewportControl
     Private _hintDisplayStatus As CADHintWindowDisplayStatus
 
     ''' <summary>
-    ''' Whether base units are displayed
+    ''' Whether the right mouse button was pressed last
     ''' </summary>
-    Private _isDisplayBaseUnits As Boolean
+    Private _rightButtonDown As Boolean
 
     ''' <summary>
     ''' The display base units property identifier
@@ -319,7 +319,7 @@ Partial Public Class CADViewportControl
         LicenseManager.Validate(GetType(CADViewportControl), Me)
         InitializeComponent()
         _linearPaths = New List(Of devDept.Eyeshot.Entities.LinearPath)
-        _cadEntities = New List(Of CADEntity)
+        _invalidatedEntities = New List(Of CADEntity)
         CADMeshes = New ObservableCollectionWithElementPropertyChanged(Of CADMesh)
         CADPaths = New ObservableCollectionWithElementPropertyChanged(Of CADLinearPath)
         CADPlanes = New ObservableCollectionWithElementPropertyChanged(Of CADPlane)
