@@ -33,17 +33,17 @@ Partial Public Class CADViewportControl
             Me.PanModeMenuItem.Checked = False
 
             ' Deselect entities
-            For Each e As Entity In CADViewport.Entities
+            For Each entity As Entity In CADViewport.Entities
                 ' Selection is cleared on entering and on leaving the mode, so no selection
                 ' carries over between modes.
-                e.Selected = False
+                entity.Selected = False
             Next
 
             ' The button is matched by the localized select string, so its pushed state follows
             ' the mode only while the names agree.
-            For Each b As devDept.Eyeshot.ToolBarButton In CADViewport.ActiveViewport.ToolBar.Buttons
-                If b.Name = Resources2.str_Select Then
-                    b.Pushed = value
+            For Each button As devDept.Eyeshot.ToolBarButton In CADViewport.ActiveViewport.ToolBar.Buttons
+                If button.Name = Resources2.str_Select Then
+                    button.Pushed = value
                 End If
             Next
 
@@ -77,9 +77,9 @@ Partial Public Class CADViewportControl
                 Me.UpdateDisplayMode()
                 ' The handler is copied to a local before the null check, so an unsubscribe
                 ' between the check and the call cannot leave a null delegate to invoke.
-                Dim ccPropertyChanged As PropertyChangedEventHandler = Me.PropertyChangedEvent
-                If (ccPropertyChanged IsNot Nothing) Then
-                    ccPropertyChanged.Invoke(Me, New PropertyChangedEventArgs(StringLookup.sn(368)))
+                Dim handler As PropertyChangedEventHandler = Me.PropertyChangedEvent
+                If (handler IsNot Nothing) Then
+                    handler.Invoke(Me, New PropertyChangedEventArgs(StringLookup.sn(368)))
                 End If
             End If
         End Set
@@ -94,9 +94,9 @@ Partial Public Class CADViewportControl
             If Me._drawSurfaceEnabled <> value Then
                 Me._drawSurfaceEnabled = value
                 Me.UpdateDisplayMode()
-                Dim ccPropertyChanged As PropertyChangedEventHandler = Me.PropertyChangedEvent
-                If (ccPropertyChanged IsNot Nothing) Then
-                    ccPropertyChanged.Invoke(Me, New PropertyChangedEventArgs(StringLookup.sn(372)))
+                Dim handler As PropertyChangedEventHandler = Me.PropertyChangedEvent
+                If (handler IsNot Nothing) Then
+                    handler.Invoke(Me, New PropertyChangedEventArgs(StringLookup.sn(372)))
                 End If
             End If
         End Set
@@ -118,9 +118,9 @@ Partial Public Class CADViewportControl
                     Me.CADViewport.Backface = New BackfaceSettings(CType(1, backfaceColorMethodType), System.Drawing.Color.Gray)
                 End If
                 Me.CADViewport.Invalidate()
-                Dim ccPropertyChanged As PropertyChangedEventHandler = Me.PropertyChangedEvent
-                If (ccPropertyChanged IsNot Nothing) Then
-                    ccPropertyChanged.Invoke(Me, New PropertyChangedEventArgs(StringLookup.sn(376)))
+                Dim handler As PropertyChangedEventHandler = Me.PropertyChangedEvent
+                If (handler IsNot Nothing) Then
+                    handler.Invoke(Me, New PropertyChangedEventArgs(StringLookup.sn(376)))
                 End If
             End If
         End Set
@@ -140,9 +140,9 @@ Partial Public Class CADViewportControl
                 For i = 0 To dmsArray.Length - 1
                     dmsArray(i).ShowEdges = Me._edgesEnabled
                 Next
-                Dim ccPropertyChanged As PropertyChangedEventHandler = Me.PropertyChangedEvent
-                If (ccPropertyChanged IsNot Nothing) Then
-                    ccPropertyChanged.Invoke(Me, New PropertyChangedEventArgs(StringLookup.sn(380)))
+                Dim handler As PropertyChangedEventHandler = Me.PropertyChangedEvent
+                If (handler IsNot Nothing) Then
+                    handler.Invoke(Me, New PropertyChangedEventArgs(StringLookup.sn(380)))
                 End If
             End If
         End Set
@@ -163,9 +163,9 @@ Partial Public Class CADViewportControl
                 Else
                     CADViewport.Rendered.ShadowMode = shadowType.None
                 End If
-                Dim ccPropertyChanged As PropertyChangedEventHandler = Me.PropertyChangedEvent
-                If (ccPropertyChanged IsNot Nothing) Then
-                    ccPropertyChanged.Invoke(Me, New PropertyChangedEventArgs(StringLookup.sn(384)))
+                Dim handler As PropertyChangedEventHandler = Me.PropertyChangedEvent
+                If (handler IsNot Nothing) Then
+                    handler.Invoke(Me, New PropertyChangedEventArgs(StringLookup.sn(384)))
                 End If
             End If
         End Set
@@ -202,9 +202,9 @@ Partial Public Class CADViewportControl
             If (Me._renderingQuality <> value) Then
                 Me._renderingQuality = value
                 Me.ApplyRenderingQuality(Me._renderingQuality)
-                Dim ccPropertyChanged As PropertyChangedEventHandler = Me.PropertyChangedEvent
-                If (ccPropertyChanged IsNot Nothing) Then
-                    ccPropertyChanged.Invoke(Me, New PropertyChangedEventArgs(StringLookup.sn(388)))
+                Dim handler As PropertyChangedEventHandler = Me.PropertyChangedEvent
+                If (handler IsNot Nothing) Then
+                    handler.Invoke(Me, New PropertyChangedEventArgs(StringLookup.sn(388)))
                 End If
             End If
         End Set
@@ -216,9 +216,9 @@ Partial Public Class CADViewportControl
     ''' options, so a switch fully overwrites the previous level. Any other enum value changes
     ''' nothing.
     ''' </summary>
-    Private Sub ApplyRenderingQuality(ccValue As CADRenderingQuality)
+    Private Sub ApplyRenderingQuality(quality As CADRenderingQuality)
         Dim settingsArray As DisplayModeSettingsShaded()
-        Select Case ccValue
+        Select Case quality
             Case CADRenderingQuality.LowQuality
                 Dim settingsArrayArray As DisplayModeSettingsShaded() = New DisplayModeSettingsShaded() {Me.CADViewport.Rendered, Me.CADViewport.Shaded}
                 For i = 0 To settingsArrayArray.Length - 1
@@ -247,8 +247,8 @@ Partial Public Class CADViewportControl
             ' on, planar reflections off and medium realistic shadow quality.
             Case CADRenderingQuality.MediumQuality
                 settingsArray = New DisplayModeSettingsShaded() {Me.CADViewport.Rendered, Me.CADViewport.Shaded}
-                For num2 = 0 To settingsArray.Length - 1
-                    Dim displayModeSettingsShaded As DisplayModeSettingsShaded = settingsArray(num2)
+                For i = 0 To settingsArray.Length - 1
+                    Dim displayModeSettingsShaded As DisplayModeSettingsShaded = settingsArray(i)
                     displayModeSettingsShaded.ShowEdges = True
                     displayModeSettingsShaded.ShadowMode = shadowType.Planar
                     displayModeSettingsShaded.SilhouettesDrawingMode = silhouettesDrawingType.Always
@@ -260,25 +260,25 @@ Partial Public Class CADViewportControl
     End Sub
 
 
-    Private Sub ConfigureViewport(ByVal d As devDept.Eyeshot.Design)
+    Private Sub ConfigureViewport(ByVal design As devDept.Eyeshot.Design)
         ' A Nothing design is ignored and nothing is configured.
-        If d Is Nothing Then
+        If design Is Nothing Then
             Exit Sub
         End If
-        d.ActiveViewport.Camera.ProjectionMode = projectionType.Perspective
-        d.SetView(CType(6, viewType))
-        d.ActiveViewport.Rotate.RotationMode = rotationType.Turntable
-        d.Backface.ColorMethod = CType(1, backfaceColorMethodType)
+        design.ActiveViewport.Camera.ProjectionMode = projectionType.Perspective
+        design.SetView(CType(6, viewType))
+        design.ActiveViewport.Rotate.RotationMode = rotationType.Turntable
+        design.Backface.ColorMethod = CType(1, backfaceColorMethodType)
         ' Pan, rotate and zoom all use the middle button, and only the modifier key chooses which
         ' one: none pans, Ctrl rotates, Shift zooms.
-        d.ActiveViewport.Pan.MouseButton = New MouseButton(MouseButtons.Middle, modifierKeys.None)
-        d.ActiveViewport.Rotate.MouseButton = New MouseButton(MouseButtons.Middle, devDept.Eyeshot.modifierKeys.Ctrl)
-        d.ActiveViewport.Zoom.MouseButton = New MouseButton(MouseButtons.Middle, modifierKeys.Shift)
-        d.Selection.ColorDynamic = System.Drawing.Color.White
-        d.ActiveViewport.OriginSymbol.Visible = False
-        d.ActiveViewport.Grid.Visible = False
-        d.AccurateTransparency = False
-        d.MinimumFramerate = 0
+        design.ActiveViewport.Pan.MouseButton = New MouseButton(MouseButtons.Middle, modifierKeys.None)
+        design.ActiveViewport.Rotate.MouseButton = New MouseButton(MouseButtons.Middle, devDept.Eyeshot.modifierKeys.Ctrl)
+        design.ActiveViewport.Zoom.MouseButton = New MouseButton(MouseButtons.Middle, modifierKeys.Shift)
+        design.Selection.ColorDynamic = System.Drawing.Color.White
+        design.ActiveViewport.OriginSymbol.Visible = False
+        design.ActiveViewport.Grid.Visible = False
+        design.AccurateTransparency = False
+        design.MinimumFramerate = 0
     End Sub
 
 
@@ -338,7 +338,7 @@ Partial Public Class CADViewportControl
     End Sub
 
 
-    Private Sub OnRotateClick(ByVal e As Object, ByVal x As EventArgs)
+    Private Sub OnRotateClick(ByVal sender As Object, ByVal e As EventArgs)
         ' Checking one navigation mode unchecks the other, so at most one shows checked.
         ' Unchecking sets ActionMode back to None.
         Me.ZoomModeMenuItem.Checked = Not Me.ZoomModeMenuItem.Checked
@@ -351,7 +351,7 @@ Partial Public Class CADViewportControl
     End Sub
 
 
-    Private Sub OnPanClick(ByVal e As Object, ByVal x As EventArgs)
+    Private Sub OnPanClick(ByVal sender As Object, ByVal e As EventArgs)
         Me.PanModeMenuItem.Checked = Not Me.PanModeMenuItem.Checked
         If Me.PanModeMenuItem.Checked Then
             Me.CADViewport.ActionMode = actionType.Pan
@@ -362,20 +362,20 @@ Partial Public Class CADViewportControl
     End Sub
 
 
-    Private Sub OnSectionViewClick(ByVal e As Object, ByVal x As EventArgs)
+    Private Sub OnSectionViewClick(ByVal sender As Object, ByVal e As EventArgs)
         Me.SectionView = Not Me.SectionView
     End Sub
 
 
-    Private Sub OnMeasureClick(ByVal e As Object, ByVal x As EventArgs)
+    Private Sub OnMeasureClick(ByVal sender As Object, ByVal e As EventArgs)
         Me.Measuring = Not Me.Measuring
     End Sub
 
 
-    Private Function CreateViewMenuItem(ByVal ccName As String, ByVal ccViewType As ViewTypeEnum) As ToolStripMenuItem
+    Private Function CreateViewMenuItem(ByVal caption As String, ByVal view As ViewTypeEnum) As ToolStripMenuItem
         ' All view items share one click handler, and the Tag carries the ViewTypeEnum that tells
         ' them apart.
-        Dim newItem As New ToolStripMenuItem(ccName, Nothing, AddressOf OnViewMenuItemClick) With {.Tag = ccViewType}
+        Dim newItem As New ToolStripMenuItem(caption, Nothing, AddressOf OnViewMenuItemClick) With {.Tag = view}
         Return newItem
     End Function
 

@@ -11,9 +11,9 @@ Partial Public Class CADViewportControl
 
 #Region "Meshes"
 
-    Private Sub OnMeshesCollectionChanged(e As Object, x As Specialized.NotifyCollectionChangedEventArgs)
-        If x.OldItems IsNot Nothing Then
-            For Each mesh As CADMesh In x.OldItems
+    Private Sub OnMeshesCollectionChanged(sender As Object, e As Specialized.NotifyCollectionChangedEventArgs)
+        If e.OldItems IsNot Nothing Then
+            For Each mesh As CADMesh In e.OldItems
                 CADViewport.Entities.Remove(mesh.BlockReference)
                 If GetSectionViewEnabled() Or _workingPlaneLocked Then
                     ' Walk backwards so RemoveAt(i) does not shift the entries still to be
@@ -36,15 +36,15 @@ Partial Public Class CADViewportControl
             Next
         End If
 
-        If x.NewItems IsNot Nothing Then
-            For Each mesh As CADMesh In x.NewItems
+        If e.NewItems IsNot Nothing Then
+            For Each mesh As CADMesh In e.NewItems
                 AddMeshEntities(mesh)
             Next
             ' Zoom only when this batch is the whole collection, i.e. it was loaded into an empty
             ' list, and no paths are shown. Adding 3 meshes to an empty list gives 3 = 3 and
             ' zooms. Adding 1 to a list of 4 gives 1 <> 5 and keeps the view. "And" evaluates both
             ' sides, so _cadLinearPaths must already be set.
-            If x.NewItems.Count = _meshes.Count And _cadLinearPaths.Count = 0 Then
+            If e.NewItems.Count = _meshes.Count And _cadLinearPaths.Count = 0 Then
                 ZoomFit()
             End If
         End If
@@ -53,13 +53,13 @@ Partial Public Class CADViewportControl
         CADViewport.Invalidate()
     End Sub
 
-    Private Sub OnMeshElementPropertyChanged(e As Object, x As ObservableCollectionWithElementPropertyChanged(Of CADMesh).ElementPropertyChangedEventArgs)
-        Select Case x.PropertyName
+    Private Sub OnMeshElementPropertyChanged(sender As Object, e As ObservableCollectionWithElementPropertyChanged(Of CADMesh).ElementPropertyChangedEventArgs)
+        Select Case e.PropertyName
             Case "VisibleOnCanvasChangedNotifiesSnapys"
                 _regenPending = True
             Case NameOf(CADMesh.Visible)
                 ' Only hiding sets the flag. Showing a mesh again just redraws.
-                If Not x.Element.Visible Then _regenPending = True
+                If Not e.Element.Visible Then _regenPending = True
             ' Rotation needs no extra state. The Invalidate below is enough.
             Case "Rotation"
         End Select
@@ -70,7 +70,7 @@ Partial Public Class CADViewportControl
     ''' Walks _meshes itself, so it relies on the old items still being in the collection when this
     ''' runs.
     ''' </summary>
-    Private Sub OnMeshesReset(e As Object, x As EventArgs)
+    Private Sub OnMeshesReset(sender As Object, e As EventArgs)
         For Each mesh As CADMesh In _meshes
             CADViewport.Entities.Remove(mesh.BlockReference)
             If GetSectionViewEnabled() Or _workingPlaneLocked Then
@@ -127,19 +127,19 @@ Partial Public Class CADViewportControl
         End Set
     End Property
 
-    Private Sub OnPathsCollectionChanged(e As Object, x As Specialized.NotifyCollectionChangedEventArgs)
-        If x.OldItems IsNot Nothing Then
-            For Each Entity As CADLinearPath In x.OldItems
+    Private Sub OnPathsCollectionChanged(sender As Object, e As Specialized.NotifyCollectionChangedEventArgs)
+        If e.OldItems IsNot Nothing Then
+            For Each Entity As CADLinearPath In e.OldItems
                 CADViewport.Entities.Remove(Entity.BlockReference)
                 Entity.disposeDevDeptEntity(CADViewport)
             Next
         End If
-        If x.NewItems IsNot Nothing Then
-            For Each Entity As CADLinearPath In x.NewItems
+        If e.NewItems IsNot Nothing Then
+            For Each Entity As CADLinearPath In e.NewItems
                 CADViewport.Entities.Add(Entity.devDeptEntity(CADViewport))
             Next
             ' Same zoom rule as for meshes: first load into an empty list, with no meshes present.
-            If x.NewItems.Count = _cadLinearPaths.Count And _meshes.Count = 0 Then
+            If e.NewItems.Count = _cadLinearPaths.Count And _meshes.Count = 0 Then
                 ZoomFit()
             End If
         End If
@@ -147,7 +147,7 @@ Partial Public Class CADViewportControl
         CADViewport.Invalidate()
     End Sub
 
-    Private Sub OnPathsReset(e As Object, x As EventArgs)
+    Private Sub OnPathsReset(sender As Object, e As EventArgs)
         ' Walks the collection itself, so it relies on the items still being present when this
         ' runs.
         For Each Entity In CADPaths
@@ -157,8 +157,8 @@ Partial Public Class CADViewportControl
         CADViewport.Invalidate()
     End Sub
 
-    Private Sub OnPathElementPropertyChanged(e As Object, x As ObservableCollectionWithElementPropertyChanged(Of CADLinearPath).ElementPropertyChangedEventArgs)
-        Select Case x.PropertyName
+    Private Sub OnPathElementPropertyChanged(sender As Object, e As ObservableCollectionWithElementPropertyChanged(Of CADLinearPath).ElementPropertyChangedEventArgs)
+        Select Case e.PropertyName
             Case "VisibleOnCanvasChangedNotifiesSnapys"
                 _regenPending = True
             ' The name "Rotation" matches a path property of that name.
@@ -202,26 +202,26 @@ Partial Public Class CADViewportControl
         End Set
     End Property
 
-    Private Sub OnPlanesCollectionChanged(e As Object, x As Specialized.NotifyCollectionChangedEventArgs)
-        If x.OldItems IsNot Nothing Then
-            For Each Entity As CADPlane In x.OldItems
+    Private Sub OnPlanesCollectionChanged(sender As Object, e As Specialized.NotifyCollectionChangedEventArgs)
+        If e.OldItems IsNot Nothing Then
+            For Each Entity As CADPlane In e.OldItems
                 CADViewport.Entities.Remove(Entity.BlockReference)
                 Entity.disposeDevDeptEntity(CADViewport)
             Next
         End If
-        If x.NewItems IsNot Nothing Then
-            For Each Entity As CADPlane In x.NewItems
+        If e.NewItems IsNot Nothing Then
+            For Each Entity As CADPlane In e.NewItems
                 CADViewport.Entities.Add(Entity.devDeptEntity(CADViewport))
             Next
             ' Only meshes block this zoom. Paths and entities already shown do not.
-            If x.NewItems.Count = _cadPlanes.Count And _meshes.Count = 0 Then
+            If e.NewItems.Count = _cadPlanes.Count And _meshes.Count = 0 Then
                 ZoomFit()
             End If
         End If
         CADViewport.Invalidate()
     End Sub
 
-    Private Sub OnPlanesReset(e As Object, x As EventArgs)
+    Private Sub OnPlanesReset(sender As Object, e As EventArgs)
         For Each Entity In CADPlanes
             CADViewport.Entities.Remove(Entity.BlockReference)
             Entity.disposeDevDeptEntity(CADViewport)
@@ -229,8 +229,8 @@ Partial Public Class CADViewportControl
         CADViewport.Invalidate()
     End Sub
 
-    Private Sub OnPlaneElementPropertyChanged(e As Object, x As ObservableCollectionWithElementPropertyChanged(Of CADPlane).ElementPropertyChangedEventArgs)
-        Select Case x.PropertyName
+    Private Sub OnPlaneElementPropertyChanged(sender As Object, e As ObservableCollectionWithElementPropertyChanged(Of CADPlane).ElementPropertyChangedEventArgs)
+        Select Case e.PropertyName
             Case "VisibleOnCanvasChangedNotifiesSnapys"
                 _regenPending = True
         End Select

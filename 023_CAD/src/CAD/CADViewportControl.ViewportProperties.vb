@@ -21,13 +21,13 @@ Partial Public Class CADViewportControl
     ''' <summary>
     ''' A viewportot frissítő eseménykezelő (ha a bejegyzések változnak)
     ''' </summary>
-    ''' <param name="e">Eseményargumentum: azt írja le, hogy miben változott meg a bejegyzés</param>
-    ''' <param name="x">Eseményargumentum: ez utal a változási adatok közül arra, hogy konkrétan mikre vonatkozóan történt módosítás</param>
-    Private Sub OnEntitiesChanged(e As Object, x As System.Collections.Specialized.NotifyCollectionChangedEventArgs)
+    ''' <param name="sender">Eseményargumentum: azt írja le, hogy miben változott meg a bejegyzés</param>
+    ''' <param name="e">Eseményargumentum: ez utal a változási adatok közül arra, hogy konkrétan mikre vonatkozóan történt módosítás</param>
+    Private Sub OnEntitiesChanged(sender As Object, e As System.Collections.Specialized.NotifyCollectionChangedEventArgs)
         'If the data collection gets fewer items
-        If x.OldItems IsNot Nothing Then
+        If e.OldItems IsNot Nothing Then
             ' Each removed entity is taken out of the scene before it is disposed.
-            For Each CADEntity As CADEntity In x.OldItems
+            For Each CADEntity As CADEntity In e.OldItems
                 _invalidatedEntities.Remove(CADEntity)
                 CADViewport.Entities.Remove(CADEntity.BlockReference)
                 CADEntity.disposeDevDeptEntity(CADViewport)
@@ -35,9 +35,9 @@ Partial Public Class CADViewportControl
         End If
 
         'If the data collection gets some items
-        If x.NewItems IsNot Nothing Then
+        If e.NewItems IsNot Nothing Then
 
-            For Each CADEntity As CADEntity In x.NewItems
+            For Each CADEntity As CADEntity In e.NewItems
                 ' Invalidated is cleared when an entity is added. Later property changes put it
                 ' back into _invalidatedEntities only if it has been invalidated again.
                 CADEntity.Invalidated = False
@@ -53,7 +53,7 @@ Partial Public Class CADViewportControl
 
 
             'If the Overlay container was empty and now it is filled with one or more elements: that probably means, the first Overlay generation
-            If x.NewItems.Count = _cadEntityCollection.Count And _meshes.Count = 0 Then
+            If e.NewItems.Count = _cadEntityCollection.Count And _meshes.Count = 0 Then
                 ZoomFit()
             End If
         End If
@@ -66,7 +66,7 @@ Partial Public Class CADViewportControl
     ''' A reset walks _cadEntityCollection as it is when the event is raised. _invalidatedEntities is
     ''' not cleared here.
     ''' </summary>
-    Private Sub OnEntitiesReset(e As Object, x As EventArgs)
+    Private Sub OnEntitiesReset(sender As Object, e As EventArgs)
         For Each CADEntity As CADEntity In _cadEntityCollection
             CADViewport.Entities.Remove(CADEntity.BlockReference)
             CADEntity.disposeDevDeptEntity(CADViewport)
@@ -74,16 +74,16 @@ Partial Public Class CADViewportControl
         CADViewport.Invalidate()
     End Sub
 
-    Private Sub OnEntityElementPropertyChanged(e As Object, x As ObservableCollectionWithElementPropertyChanged(Of CADEntity).ElementPropertyChangedEventArgs)
+    Private Sub OnEntityElementPropertyChanged(sender As Object, e As ObservableCollectionWithElementPropertyChanged(Of CADEntity).ElementPropertyChangedEventArgs)
 
         ' Changes to any other property name are ignored.
-        If x.PropertyName = Features.StringLookup.sn(200) Then
+        If e.PropertyName = Features.StringLookup.sn(200) Then
             _regenPending = True
             CADViewport.Invalidate()
-        ElseIf x.PropertyName = Features.StringLookup.sn(188) Then
+        ElseIf e.PropertyName = Features.StringLookup.sn(188) Then
             'Update only if the element was "invalidated"
-            If x.Element.Invalidated Then
-                _invalidatedEntities.Add(x.Element)
+            If e.Element.Invalidated Then
+                _invalidatedEntities.Add(e.Element)
                 CADViewport.Invalidate()
             End If
         End If
@@ -228,20 +228,20 @@ Partial Public Class CADViewportControl
             If GetSectionViewEnabled() = value Then Exit Property
             SetSectionViewEnabled(value)
 
-            Dim u As devDept.Eyeshot.ToolBarButton
-            For Each u In Me.CADViewport.ActiveViewport.ToolBar.Buttons
-                If u.Name = Resources2.str_Section_View Then
-                    u.Pushed = value
+            Dim button As devDept.Eyeshot.ToolBarButton
+            For Each button In Me.CADViewport.ActiveViewport.ToolBar.Buttons
+                If button.Name = Resources2.str_Section_View Then
+                    button.Pushed = value
                 End If
             Next
 
             If GetSectionViewEnabled() Then
-                Dim me18 As CADMesh
+                Dim mesh As CADMesh
                 getRotationOriginFromBoundingBox()
                 ' While section view is on, the mesh block references are taken out of the scene.
                 ' They are added again through devDeptEntity when section view is turned off.
-                For Each me18 In _meshes
-                    CADViewport.Entities.Remove(me18.BlockReference)
+                For Each mesh In _meshes
+                    CADViewport.Entities.Remove(mesh.BlockReference)
                 Next
 
                 ' Sections are rebuilt here only when the plane is locked. The lock setter does
@@ -256,9 +256,9 @@ Partial Public Class CADViewportControl
                     CADViewport.Entities.Remove(_workingPlaneEntity)
                 End If
 
-                Dim me21 As CADEntity
-                For Each me21 In _cadEntityCollection
-                    me21.ApplySection(CADViewport)
+                Dim cadEntity As CADEntity
+                For Each cadEntity In _cadEntityCollection
+                    cadEntity.ApplySection(CADViewport)
                 Next
 
             Else
@@ -270,14 +270,14 @@ Partial Public Class CADViewportControl
                 'Visszamegy az eredeti kép
                 With CADViewport
 
-                    Dim me19 As CADMesh
-                    For Each me19 In _meshes
-                        .Entities.Add(me19.devDeptEntity(CADViewport))
+                    Dim mesh As CADMesh
+                    For Each mesh In _meshes
+                        .Entities.Add(mesh.devDeptEntity(CADViewport))
                     Next
 
-                    Dim me20 As CADEntity
-                    For Each me20 In _cadEntityCollection
-                        me20.unSection(CADViewport)
+                    Dim cadEntity As CADEntity
+                    For Each cadEntity In _cadEntityCollection
+                        cadEntity.unSection(CADViewport)
                     Next
 
                 End With
@@ -370,12 +370,12 @@ Partial Public Class CADViewportControl
             Me._measureMenuItem.Checked = value
             Me.CADViewport.Measuring = value
             'Change the measure button state
-            Dim l As devDept.Eyeshot.ToolBarButton
+            Dim button As devDept.Eyeshot.ToolBarButton
             ' The loop stops at the first Measure button. The Section View loop above updates
             ' every button whose name matches.
-            For Each l In Me.CADViewport.ActiveViewport.ToolBar.Buttons
-                If l.Name = Resources2.str_Measure Then
-                    l.Pushed = value
+            For Each button In Me.CADViewport.ActiveViewport.ToolBar.Buttons
+                If button.Name = Resources2.str_Measure Then
+                    button.Pushed = value
                     Exit For
                 End If
             Next
@@ -383,10 +383,10 @@ Partial Public Class CADViewportControl
             ' If measuring mode is enabled
             If value Then
                 'Disable the pan and rotate button state in the toolbar
-                Dim b As devDept.Eyeshot.ToolBarButton
-                For Each b In Me.CADViewport.ActiveViewport.ToolBar.Buttons
-                    If b.Name = Resources2.str_Pan Or b.Name = Resources2.str_Rotate Then
-                        b.Pushed = False
+                Dim navigationButton As devDept.Eyeshot.ToolBarButton
+                For Each navigationButton In Me.CADViewport.ActiveViewport.ToolBar.Buttons
+                    If navigationButton.Name = Resources2.str_Pan Or navigationButton.Name = Resources2.str_Rotate Then
+                        navigationButton.Pushed = False
                     End If
                 Next
 

@@ -146,13 +146,13 @@ Partial Public Class CADViewportControl
             Return
         End If
 
-        Dim point3D As Point3D = Nothing
-        ' point3D stays Nothing when the screen ray does not meet the plane. In that case neither
+        Dim planePoint As Point3D = Nothing
+        ' planePoint stays Nothing when the screen ray does not meet the plane. In that case neither
         ' the cursor point nor the handler is updated.
-        CADViewport.ScreenToPlane(e.Location, CADViewport.workingPlane, point3D)
+        CADViewport.ScreenToPlane(e.Location, CADViewport.workingPlane, planePoint)
 
-        If point3D IsNot Nothing Then
-            _cursorPoint = New UUBase.Common.Math.Geometry.Point3(point3D.ToArray())
+        If planePoint IsNot Nothing Then
+            _cursorPoint = New UUBase.Common.Math.Geometry.Point3(planePoint.ToArray())
             ' The handler is copied to a local first, so a handler removed between the check and
             ' the call cannot cause a null invoke.
             Dim mouseMoveHandler As MouseMoveEventHandler = MouseMoveEvent
@@ -331,9 +331,9 @@ Partial Public Class CADViewportControl
     ''' direction.
     ''' </summary>
     Private Function ToQuaternion(normal As Vector3D) As Quaternion
-        Dim num As Double = System.Math.Atan2(normal.Y, -normal.X)
-        Dim num2 As Double = System.Math.Atan2(-normal.Z, System.Math.Sqrt(System.Math.Pow(normal.X, 2) + System.Math.Pow(normal.Y, 2)))
-        Return New Quaternion(num2, 0, num)
+        Dim heading As Double = System.Math.Atan2(normal.Y, -normal.X)
+        Dim elevation As Double = System.Math.Atan2(-normal.Z, System.Math.Sqrt(System.Math.Pow(normal.X, 2) + System.Math.Pow(normal.Y, 2)))
+        Return New Quaternion(elevation, 0, heading)
     End Function
 
     ''' <summary>
@@ -355,23 +355,23 @@ Partial Public Class CADViewportControl
             CADViewport.workingPlane = pl
         End If
 
-        Dim vector3D As Vector3D = New Vector3D(-pl.AxisZ.X, -pl.AxisZ.Y, -pl.AxisZ.Z)
+        Dim lookDirection As Vector3D = New Vector3D(-pl.AxisZ.X, -pl.AxisZ.Y, -pl.AxisZ.Z)
 
         ' For a straight-down or straight-up direction, ToQuaternion's heading would come from
         ' Atan2(0, 0) and be meaningless, so the heading is taken from the plane's AxisY instead.
         ' Example: TopUpNorth has AxisY (0,1,0), so angle = Atan2(1, -0) = PI/2.
-        If vector3D.X = 0 And vector3D.Y = 0 Then
+        If lookDirection.X = 0 And lookDirection.Y = 0 Then
             Dim angle As Double = System.Math.Atan2(pl.AxisY.Y, -pl.AxisY.X)
 
             ' A negative Z means the camera looks down (top views). Looking up (bottom views)
             ' flips the signs of both terms.
-            If vector3D.Z < 0 Then
+            If lookDirection.Z < 0 Then
                 CADViewport.panTo(New Quaternion(System.Math.PI / 2, 0, angle), origin, handler)
             Else
                 CADViewport.panTo(New Quaternion(-System.Math.PI / 2, 0, -angle), origin, handler)
             End If
         Else
-            CADViewport.panTo(ToQuaternion(vector3D), origin, handler)
+            CADViewport.panTo(ToQuaternion(lookDirection), origin, handler)
         End If
     End Sub
 

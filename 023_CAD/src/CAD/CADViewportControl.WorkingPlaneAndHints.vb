@@ -35,8 +35,8 @@ Partial Public Class CADViewportControl
 		CADViewport.Entities.Add(_workingPlaneEntity)
 	End Sub
 
-	Private Function CreateWorkingPlaneEntity(p As Plane) As Quads.LicensedQuad
-		Dim min, max, cmin, dmax As Double
+	Private Function CreateWorkingPlaneEntity(plane As Plane) As Quads.LicensedQuad
+		Dim minX, maxX, minY, maxY As Double
 
 		' The bounds are refreshed here so that BoxMax and BoxMin reflect the entities currently
 		' present.
@@ -52,27 +52,27 @@ Partial Public Class CADViewportControl
 		Dim xValues As New List(Of Double)
 		Dim yValues As New List(Of Double)
 		For Each corner In corners
-			Dim projected As Point2D = p.Project(corner)
+			Dim projected As Point2D = plane.Project(corner)
 			xValues.Add(projected.X)
 			yValues.Add(projected.Y)
 		Next
 
-		min = xValues.Min()
-		max = xValues.Max()
-		cmin = yValues.Min()
-		dmax = yValues.Max()
+		minX = xValues.Min()
+		maxX = xValues.Max()
+		minY = yValues.Min()
+		maxY = yValues.Max()
 		' Each side is padded by the larger projected extent. For example, X from 0 to 10 and Y
 		' from 0 to 4 give a padding of 10, so X runs from -10 to 20 and Y from -10 to 14.
-		Dim mod_ = Math.Max(max - min, dmax - cmin)
-		min -= mod_
-		max += mod_
-		cmin -= mod_
-		dmax += mod_
+		Dim padding = Math.Max(maxX - minX, maxY - minY)
+		minX -= padding
+		maxX += padding
+		minY -= padding
+		maxY += padding
 
-		Dim gridp1 = p.PointAt(New Point2D(min, dmax))
-		Dim gridp2 = p.PointAt(New Point2D(max, dmax))
-		Dim gridp3 = p.PointAt(New Point2D(max, cmin))
-		Dim gridp4 = p.PointAt(New Point2D(min, cmin))
+		Dim gridp1 = plane.PointAt(New Point2D(minX, maxY))
+		Dim gridp2 = plane.PointAt(New Point2D(maxX, maxY))
+		Dim gridp3 = plane.PointAt(New Point2D(maxX, minY))
+		Dim gridp4 = plane.PointAt(New Point2D(minX, minY))
 
 		Dim grid = New Quads.LicensedQuad(gridp1, gridp2, gridp3, gridp4)
 		grid.MaterialName = Localization.Resources2.str_WorkingPlane
