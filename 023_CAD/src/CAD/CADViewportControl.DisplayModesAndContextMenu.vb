@@ -19,12 +19,12 @@ Partial Public Class CADViewportControl
             ' Selection mode is read straight from ActionMode. OnRotateClick and OnPanClick also
             ' set ActionMode, so they end selection mode without this setter's deselect and
             ' toolbar steps.
-            Return CADViewport.ActionMode = CType(10, actionType)
+            Return CADViewport.ActionMode = actionType.SelectVisibleByPick
         End Get
         Set
             ' Setting the current value again returns here, so entity selection, toolbar state and
             ' the drawing flag stay as they are.
-            If (CADViewport.ActionMode = CType(10, actionType)) = value Then
+            If (CADViewport.ActionMode = actionType.SelectVisibleByPick) = value Then
                 Exit Property
             End If
             ' ActionMode is replaced below in both branches, so neither navigation menu check
@@ -48,7 +48,7 @@ Partial Public Class CADViewportControl
             Next
 
             If value Then
-                CADViewport.ActionMode = CType(10, actionType)
+                CADViewport.ActionMode = actionType.SelectVisibleByPick
             Else
                 CADViewport.ActionMode = actionType.None
                 ' Leaving selection mode restores Measuring from _isMeasuring rather than simply
@@ -266,7 +266,7 @@ Partial Public Class CADViewportControl
             Exit Sub
         End If
         design.ActiveViewport.Camera.ProjectionMode = projectionType.Perspective
-        design.SetView(CType(6, viewType))
+        design.SetView(viewType.Isometric)
         design.ActiveViewport.Rotate.RotationMode = rotationType.Turntable
         design.Backface.ColorMethod = CType(1, backfaceColorMethodType)
         ' Pan, rotate and zoom all use the middle button, and only the modifier key chooses which

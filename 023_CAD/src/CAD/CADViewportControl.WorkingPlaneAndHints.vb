@@ -272,7 +272,7 @@ Partial Public Class CADViewportControl
 		glyph.Add(New Point3D(3, 0, 0))
 		Dim glyphOutline As New LinearPath(glyph)
 
-		Return New CADMesh((New Region(glyphOutline).SweepAsMesh(glyphPath, 0.1, CType(1, devDept.Geometry.Entities.sweepMethodType), CType(5, devDept.Geometry.Entities.GMesh.natureType))), Color.Black).transform(cp.getInverseXZTransform)
+		Return New CADMesh((New Region(glyphOutline).SweepAsMesh(glyphPath, 0.1, devDept.Geometry.Entities.sweepMethodType.DCM, CType(5, devDept.Geometry.Entities.GMesh.natureType))), Color.Black).transform(cp.getInverseXZTransform)
 	End Function
 End Class
 
