@@ -375,8 +375,7 @@ Partial Public Class CADViewportControl
     Private Function CreateViewMenuItem(ByVal caption As String, ByVal view As ViewTypeEnum) As ToolStripMenuItem
         ' All view items share one click handler, and the Tag carries the ViewTypeEnum that tells
         ' them apart.
-        Dim newItem As New ToolStripMenuItem(caption, Nothing, AddressOf OnViewMenuItemClick) With {.Tag = view}
-        Return newItem
+        Return New ToolStripMenuItem(caption, Nothing, AddressOf OnViewMenuItemClick) With {.Tag = view}
     End Function
 
 #End Region

@@ -264,8 +264,7 @@ Partial Public Class CADViewportControl
     End Sub
 
     Public Sub RasterToClipboard()
-        Dim image As Drawing.Bitmap = RenderToBitmap()
-        My.Computer.Clipboard.SetImage(image)
+        My.Computer.Clipboard.SetImage(RenderToBitmap())
     End Sub
 
     Public Function RenderToBitmap() As Drawing.Bitmap
