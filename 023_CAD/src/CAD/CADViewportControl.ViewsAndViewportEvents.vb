@@ -146,13 +146,13 @@ Partial Public Class CADViewportControl
             Return
         End If
 
-        Dim point3D As Point3D = Nothing
-        ' point3D stays Nothing when the screen ray does not meet the plane. In that case neither
+        Dim planePoint As Point3D = Nothing
+        ' planePoint stays Nothing when the screen ray does not meet the plane. In that case neither
         ' the cursor point nor the handler is updated.
-        CADViewport.ScreenToPlane(e.Location, CADViewport.workingPlane, point3D)
+        CADViewport.ScreenToPlane(e.Location, CADViewport.workingPlane, planePoint)
 
-        If point3D IsNot Nothing Then
-            _cursorPoint = New UUBase.Common.Math.Geometry.Point3(point3D.ToArray())
+        If planePoint IsNot Nothing Then
+            _cursorPoint = New UUBase.Common.Math.Geometry.Point3(planePoint.ToArray())
             ' The handler is copied to a local first, so a handler removed between the check and
             ' the call cannot cause a null invoke.
             Dim mouseMoveHandler As MouseMoveEventHandler = MouseMoveEvent
@@ -186,8 +186,8 @@ Partial Public Class CADViewportControl
             SelectionMode = False
             Measuring = False
         Else
-            SelectionMode = _isDrawingEnabled
-            Measuring = _isLocked
+            SelectionMode = _selectionModeEnabled
+            Measuring = _isMeasuring
         End If
 
         ' Each menu item is checked only while its own button is pushed. A click on any other
@@ -209,8 +209,8 @@ Partial Public Class CADViewportControl
 
         Dim selectionChangedHandler As SelectionChangedEventHandler = SelectionChangedEvent
         If selectionChangedHandler IsNot Nothing Then
-            ' The event carries Right when _isDisplayBaseUnits is set, and Left otherwise.
-            selectionChangedHandler.Invoke(sender, New SelectionChangedEventArgs(If(_isDisplayBaseUnits, MouseButtons.Right, MouseButtons.Left)))
+            ' The event carries Right when _rightButtonDown is set, and Left otherwise.
+            selectionChangedHandler.Invoke(sender, New SelectionChangedEventArgs(If(_rightButtonDown, MouseButtons.Right, MouseButtons.Left)))
         End If
     End Sub
 
@@ -264,8 +264,7 @@ Partial Public Class CADViewportControl
     End Sub
 
     Public Sub RasterToClipboard()
-        Dim image As Drawing.Bitmap = RenderToBitmap()
-        My.Computer.Clipboard.SetImage(image)
+        My.Computer.Clipboard.SetImage(RenderToBitmap())
     End Sub
 
     Public Function RenderToBitmap() As Drawing.Bitmap
@@ -305,10 +304,10 @@ Partial Public Class CADViewportControl
         CADViewport.PlanarShadowOpacity = 1.0
 
         _measureButton = New devDept.Eyeshot.ToolBarButton(ResourceImages.B_W_ruler, Resources2.str_Measure, Resources2.str_Invoke_Measureing_Tool, devDept.Eyeshot.ToolBarButton.styleType.ToggleButton, True)
-        _planeToolButtonSecondary = New devDept.Eyeshot.ToolBarButton(ResourceImages.B_W_Section_View_32x32, Resources2.str_Section_View, Resources2.str_Toggle_Section_View, devDept.Eyeshot.ToolBarButton.styleType.ToggleButton, True)
+        _sectionViewButton = New devDept.Eyeshot.ToolBarButton(ResourceImages.B_W_Section_View_32x32, Resources2.str_Section_View, Resources2.str_Toggle_Section_View, devDept.Eyeshot.ToolBarButton.styleType.ToggleButton, True)
         _toolBar = New devDept.Eyeshot.ToolBar(devDept.Eyeshot.ToolBar.positionType.HorizontalTopRight, True, New devDept.Eyeshot.ToolBarButton() {
             _measureButton,
-            _planeToolButtonSecondary,
+            _sectionViewButton,
             New devDept.Eyeshot.ToolBarButton(Nothing, Resources2.str_Pan, Resources2.str_Pan, devDept.Eyeshot.ToolBarButton.styleType.ToggleButton, True),
             New devDept.Eyeshot.ToolBarButton(Nothing, Resources2.str_Rotate, Resources2.str_Rotate, devDept.Eyeshot.ToolBarButton.styleType.ToggleButton, True)
         })
@@ -331,13 +330,13 @@ Partial Public Class CADViewportControl
     ''' direction.
     ''' </summary>
     Private Function ToQuaternion(normal As Vector3D) As Quaternion
-        Dim num As Double = System.Math.Atan2(normal.Y, -normal.X)
-        Dim num2 As Double = System.Math.Atan2(-normal.Z, System.Math.Sqrt(System.Math.Pow(normal.X, 2) + System.Math.Pow(normal.Y, 2)))
-        Return New Quaternion(num2, 0, num)
+        Dim heading As Double = System.Math.Atan2(normal.Y, -normal.X)
+        Dim elevation As Double = System.Math.Atan2(-normal.Z, System.Math.Sqrt(System.Math.Pow(normal.X, 2) + System.Math.Pow(normal.Y, 2)))
+        Return New Quaternion(elevation, 0, heading)
     End Function
 
     ''' <summary>
-    ''' Moves the camera to look along the plane's negated AxisZ. While _forceUpdate is set, the
+    ''' Moves the camera to look along the plane's negated AxisZ. While _workingPlaneLocked is set, the
     ''' camera still moves but the working plane is left unchanged. When setOrigin is False, Nothing
     ''' is passed as the origin, and every setView call passes False.
     ''' </summary>
@@ -351,33 +350,33 @@ Partial Public Class CADViewportControl
             origin = pl.Origin
         End If
 
-        If Not _forceUpdate Then
+        If Not _workingPlaneLocked Then
             CADViewport.workingPlane = pl
         End If
 
-        Dim vector3D As Vector3D = New Vector3D(-pl.AxisZ.X, -pl.AxisZ.Y, -pl.AxisZ.Z)
+        Dim lookDirection As Vector3D = New Vector3D(-pl.AxisZ.X, -pl.AxisZ.Y, -pl.AxisZ.Z)
 
         ' For a straight-down or straight-up direction, ToQuaternion's heading would come from
         ' Atan2(0, 0) and be meaningless, so the heading is taken from the plane's AxisY instead.
         ' Example: TopUpNorth has AxisY (0,1,0), so angle = Atan2(1, -0) = PI/2.
-        If vector3D.X = 0 And vector3D.Y = 0 Then
+        If lookDirection.X = 0 And lookDirection.Y = 0 Then
             Dim angle As Double = System.Math.Atan2(pl.AxisY.Y, -pl.AxisY.X)
 
             ' A negative Z means the camera looks down (top views). Looking up (bottom views)
             ' flips the signs of both terms.
-            If vector3D.Z < 0 Then
+            If lookDirection.Z < 0 Then
                 CADViewport.panTo(New Quaternion(System.Math.PI / 2, 0, angle), origin, handler)
             Else
                 CADViewport.panTo(New Quaternion(-System.Math.PI / 2, 0, -angle), origin, handler)
             End If
         Else
-            CADViewport.panTo(ToQuaternion(vector3D), origin, handler)
+            CADViewport.panTo(ToQuaternion(lookDirection), origin, handler)
         End If
     End Sub
 
     Public Sub getRotationOriginFromBoundingBox()
-        If _boundingBoxEntity IsNot Nothing Then
-            CADViewport.Entities.Remove(_boundingBoxEntity)
+        If _workingPlaneEntity IsNot Nothing Then
+            CADViewport.Entities.Remove(_workingPlaneEntity)
         End If
 
         ' The helper box is removed first so that it does not count in the extents it is rebuilt
@@ -386,8 +385,8 @@ Partial Public Class CADViewportControl
         CADViewport.Entities.UpdateBoundingBox()
         _planeOrigin = 0.5 * CADViewport.Entities.BoxMax + 0.5 * CADViewport.Entities.BoxMin
 
-        If _boundingBoxEntity IsNot Nothing Then
-            CADViewport.Entities.Add(_boundingBoxEntity)
+        If _workingPlaneEntity IsNot Nothing Then
+            CADViewport.Entities.Add(_workingPlaneEntity)
         End If
     End Sub
 
