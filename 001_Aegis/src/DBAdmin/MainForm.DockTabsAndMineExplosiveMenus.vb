@@ -128,7 +128,7 @@ Partial Public Class MainForm
         ' The item is added before the grid is rebound, so it is present when it is selected and
         ' shown.
         square.Mines.Add(newMine)
-        q.EnumerableEx.Grid_Refill(MinesNPGridControl, square.Mines)
+        Common.EnumerableEx.Grid_Refill(MinesNPGridControl, square.Mines)
         MinesNPGridControl.SelectElement(newMine)
         OpenItemForm(newMine)
 
@@ -141,7 +141,7 @@ Partial Public Class MainForm
             CloseItemForm(elem)
             square.Mines.Remove(elem)
         Next
-        q.EnumerableEx.Grid_Refill(MinesNPGridControl, square.Mines)
+        Common.EnumerableEx.Grid_Refill(MinesNPGridControl, square.Mines)
 
     End Sub
     Private Sub MinesExportToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles MinesExportToolStripMenuItem.Click
@@ -173,7 +173,7 @@ Partial Public Class MainForm
         square.Explosives.Add(newExplosive)
 
 
-        q.EnumerableEx.Grid_Refill(ExplosivesNPGridControl, square.Explosives)
+        Common.EnumerableEx.Grid_Refill(ExplosivesNPGridControl, square.Explosives)
         ExplosivesNPGridControl.SelectElement(newExplosive)
         OpenItemForm(newExplosive)
 
@@ -198,7 +198,7 @@ Partial Public Class MainForm
             CloseItemForm(elem)
             square.Explosives.Remove(elem)
         Next
-        q.EnumerableEx.Grid_Refill(ExplosivesNPGridControl, square.Explosives)
+        Common.EnumerableEx.Grid_Refill(ExplosivesNPGridControl, square.Explosives)
         ExplosivesNPGridControl.Refresh()
 
     End Sub
@@ -224,7 +224,7 @@ Partial Public Class MainForm
 
 
         Next
-        q.EnumerableEx.Grid_Refill(ExplosivesNPGridControl, square.Explosives)
+        Common.EnumerableEx.Grid_Refill(ExplosivesNPGridControl, square.Explosives)
 
 
     End Sub
@@ -243,7 +243,7 @@ Partial Public Class MainForm
         newRock = AddItem(Of Rock)(My.Resources.UI_Strings.str_Rock, square.Rocks)
         square.Rocks.Add(newRock)
 
-        q.EnumerableEx.Grid_Refill(RocksNPGridControl, square.Rocks)
+        Common.EnumerableEx.Grid_Refill(RocksNPGridControl, square.Rocks)
         RocksNPGridControl.SelectElement(newRock)
         OpenItemForm(newRock)
 

@@ -52,7 +52,7 @@ Namespace DBAdmin
             Next
 
             ' The grid is rebound once, after every selected rig has been removed.
-            q.EnumerableEx.Grid_Refill(DrillRigsNPGridControl, RepositoryService.DrillRigs)
+            Common.EnumerableEx.Grid_Refill(DrillRigsNPGridControl, RepositoryService.DrillRigs)
             DrillRigsNPGridControl.Refresh()
         End Sub
 
@@ -82,7 +82,7 @@ Namespace DBAdmin
                 If newDrillRig IsNot Nothing Then repository.Add(newDrillRig)
             Next
 
-            q.EnumerableEx.Grid_Refill(DrillRigsNPGridControl, RepositoryService.DrillRigs)
+            Common.EnumerableEx.Grid_Refill(DrillRigsNPGridControl, RepositoryService.DrillRigs)
         End Sub
 
         ''' <summary>

@@ -111,7 +111,7 @@ Partial Public Class MainForm
 
 		If item IsNot Nothing Then
 			repository.Add(item)
-			q.EnumerableEx.Grid_Refill(grid, repository)
+			Common.EnumerableEx.Grid_Refill(grid, repository)
 		End If
 	End Sub
 #End Region
@@ -267,23 +267,23 @@ Partial Public Class MainForm
 	Private Sub SetSetDefaultEntries()
 		If _global.ActiveProject Is Nothing Then Exit Sub
 		If SetSet(_rfService.Rocks, _global.ActiveProject.Ore) Then
-			q.EnumerableEx.Grid_Refill(RocksNPGridControl, _rfService.Rocks)
+			Common.EnumerableEx.Grid_Refill(RocksNPGridControl, _rfService.Rocks)
 		End If
 		' When Ore and HostRock are equal, the first call has already added the rock, so this call
 		' adds no duplicate.
 		If SetSet(_rfService.Rocks, _global.ActiveProject.HostRock) Then
-			q.EnumerableEx.Grid_Refill(RocksNPGridControl, _rfService.Rocks)
+			Common.EnumerableEx.Grid_Refill(RocksNPGridControl, _rfService.Rocks)
 		End If
 		' AndAlso skips SetSet when there are no loading parameters.
 		If _global.ActiveProject.LoadingParameters IsNot Nothing AndAlso SetSet(_rfService.Explosives, _global.ActiveProject.LoadingParameters.Explosive) Then
-			q.EnumerableEx.Grid_Refill(ExplosivesNPGridControl, _rfService.Explosives)
+			Common.EnumerableEx.Grid_Refill(ExplosivesNPGridControl, _rfService.Explosives)
 		End If
 		If _global.ActiveProject.PrimingParameters IsNot Nothing Then
 			If SetSet(_rfService.Primers, _global.ActiveProject.PrimingParameters.Primer) Then
-				q.EnumerableEx.Grid_Refill(PrimersNPGridControl, _rfService.Primers)
+				Common.EnumerableEx.Grid_Refill(PrimersNPGridControl, _rfService.Primers)
 			End If
 			If SetSet(_rfService.Detonators, _global.ActiveProject.PrimingParameters.Detonator) Then
-				q.EnumerableEx.Grid_Refill(DetonatorsNPGridControl, _rfService.Detonators)
+				Common.EnumerableEx.Grid_Refill(DetonatorsNPGridControl, _rfService.Detonators)
 			End If
 		End If
 	End Sub

@@ -33,7 +33,7 @@ Partial Public Class MainForm
 
         ' The grid and repository are persisted once, after all removals, and this runs even when
         ' nothing was selected.
-        q.EnumerableEx.Grid_Refill(RocksNPGridControl, flatFileRepositoryService.Rocks)
+        Common.EnumerableEx.Grid_Refill(RocksNPGridControl, flatFileRepositoryService.Rocks)
 
         RocksNPGridControl.Refresh()
     End Sub
@@ -55,7 +55,7 @@ Partial Public Class MainForm
             repository.Add(newRock)
         Next
 
-        q.EnumerableEx.Grid_Refill(RocksNPGridControl, Me.flatFileRepositoryService.Rocks)
+        Common.EnumerableEx.Grid_Refill(RocksNPGridControl, Me.flatFileRepositoryService.Rocks)
 
     End Sub
 
@@ -82,7 +82,7 @@ Partial Public Class MainForm
 
         Me.flatFileRepositoryService.Primers.Add(newPrimer)
 
-        q.EnumerableEx.Grid_Refill(PrimersNPGridControl, Me.flatFileRepositoryService.Primers)
+        Common.EnumerableEx.Grid_Refill(PrimersNPGridControl, Me.flatFileRepositoryService.Primers)
 
         ' Selection happens after the new primer has been added and persisted.
         PrimersNPGridControl.SelectElement(newPrimer)
@@ -116,7 +116,7 @@ Partial Public Class MainForm
             flatFileRepositoryService.Primers.Remove(primerToDelete)
         Next
 
-        q.EnumerableEx.Grid_Refill(PrimersNPGridControl, Me.flatFileRepositoryService.Primers)
+        Common.EnumerableEx.Grid_Refill(PrimersNPGridControl, Me.flatFileRepositoryService.Primers)
         PrimersNPGridControl.Refresh()
 
     End Sub
@@ -134,7 +134,7 @@ Partial Public Class MainForm
             repository.Add(newPrimer)
         Next
 
-        q.EnumerableEx.Grid_Refill(PrimersNPGridControl, Me.flatFileRepositoryService.Primers)
+        Common.EnumerableEx.Grid_Refill(PrimersNPGridControl, Me.flatFileRepositoryService.Primers)
 
     End Sub
 
@@ -160,7 +160,7 @@ Partial Public Class MainForm
 
         Me.flatFileRepositoryService.Detonators.Add(newDetonator)
 
-        q.EnumerableEx.Grid_Refill(DetonatorsNPGridControl, Me.flatFileRepositoryService.Detonators)
+        Common.EnumerableEx.Grid_Refill(DetonatorsNPGridControl, Me.flatFileRepositoryService.Detonators)
 
         DetonatorsNPGridControl.SelectElement(newDetonator)
 
@@ -191,7 +191,7 @@ Partial Public Class MainForm
             CloseItemForm(detonatorToDelete)
             flatFileRepositoryService.Detonators.Remove(detonatorToDelete)
         Next
-        q.EnumerableEx.Grid_Refill(DetonatorsNPGridControl, Me.flatFileRepositoryService.Detonators)
+        Common.EnumerableEx.Grid_Refill(DetonatorsNPGridControl, Me.flatFileRepositoryService.Detonators)
         DetonatorsNPGridControl.Refresh()
 
     End Sub
@@ -209,7 +209,7 @@ Partial Public Class MainForm
             repository.Add(newdecotrnator)
         Next
 
-        q.EnumerableEx.Grid_Refill(DetonatorsNPGridControl, Me.flatFileRepositoryService.Detonators)
+        Common.EnumerableEx.Grid_Refill(DetonatorsNPGridControl, Me.flatFileRepositoryService.Detonators)
 
     End Sub
 
@@ -236,7 +236,7 @@ Partial Public Class MainForm
 
         Me.flatFileRepositoryService.DrillRigs.Add(newDrillRig)
 
-        q.EnumerableEx.Grid_Refill(DrillRigsNPGridControl, Me.flatFileRepositoryService.DrillRigs)
+        Common.EnumerableEx.Grid_Refill(DrillRigsNPGridControl, Me.flatFileRepositoryService.DrillRigs)
 
         DrillRigsNPGridControl.SelectElement(newDrillRig)
 

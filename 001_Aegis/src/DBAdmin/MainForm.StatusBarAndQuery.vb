@@ -175,15 +175,15 @@ Partial Public Class MainForm
 
         ' Each DirectCast throws InvalidCastException if the repository property is not the
         ' matching IRepository(Of T).
-        q.EnumerableEx.Grid_Refill(Me.MinesNPGridControl, DirectCast(Me.m_CompressFRSRepo.Mines, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Mine)))
+        Common.EnumerableEx.Grid_Refill(Me.MinesNPGridControl, DirectCast(Me.m_CompressFRSRepo.Mines, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Mine)))
 
-        q.EnumerableEx.Grid_Refill(Me.ExplosivesNPGridControl, DirectCast(Me.m_CompressFRSRepo.Explosives, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Explosive)))
+        Common.EnumerableEx.Grid_Refill(Me.ExplosivesNPGridControl, DirectCast(Me.m_CompressFRSRepo.Explosives, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Explosive)))
 
-        q.EnumerableEx.Grid_Refill(Me.RocksNPGridControl, DirectCast(Me.m_CompressFRSRepo.Rocks, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Rock)))
+        Common.EnumerableEx.Grid_Refill(Me.RocksNPGridControl, DirectCast(Me.m_CompressFRSRepo.Rocks, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Rock)))
 
-        q.EnumerableEx.Grid_Refill(Me.PrimersNPGridControl, DirectCast(Me.m_CompressFRSRepo.Primers, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Primer)))
-        q.EnumerableEx.Grid_Refill(Me.DetonatorsNPGridControl, DirectCast(Me.m_CompressFRSRepo.Detonators, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Detonator)))
-        q.EnumerableEx.Grid_Refill(Me.DrillRigsNPGridControl, DirectCast(Me.m_CompressFRSRepo.DrillRigs, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.DrillRig)))
+        Common.EnumerableEx.Grid_Refill(Me.PrimersNPGridControl, DirectCast(Me.m_CompressFRSRepo.Primers, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Primer)))
+        Common.EnumerableEx.Grid_Refill(Me.DetonatorsNPGridControl, DirectCast(Me.m_CompressFRSRepo.Detonators, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Detonator)))
+        Common.EnumerableEx.Grid_Refill(Me.DrillRigsNPGridControl, DirectCast(Me.m_CompressFRSRepo.DrillRigs, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.DrillRig)))
 
     End Sub
 #End Region

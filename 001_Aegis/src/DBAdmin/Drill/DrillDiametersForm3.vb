@@ -147,7 +147,7 @@ Public Class DrillDiametersForm3
             AllAvailBitDataGrid.AddRange(AvailBitDataGrid)
         End If
 
-        q.EnumerableEx.Grid_Refill(BitDiameterGridControl, AllAvailBitDataGrid)
+        Common.EnumerableEx.Grid_Refill(BitDiameterGridControl, AllAvailBitDataGrid)
     End Sub
 
     Private Sub ButtonItem1_Click(ByVal a As Object, ByVal b As EventArgs) Handles PrintButton.Click

@@ -66,7 +66,7 @@ Partial Public Class DrillForm2
         Me.DrillRig.AvailableHoleDiameters.Add(New DrillRigHoleDiameter())
         ' The whole list is reloaded and then re-sorted, so the new row appears at its sorted
         ' position rather than at the end.
-        q.EnumerableEx.Grid_Refill(Me.BitDiameterGridControl, Me.DrillRig.AvailableHoleDiameters)
+        Common.EnumerableEx.Grid_Refill(Me.BitDiameterGridControl, Me.DrillRig.AvailableHoleDiameters)
         SortGridByDiameter()
     End Sub
 
@@ -79,7 +79,7 @@ Partial Public Class DrillForm2
             For Each e As DrillRigHoleDiameter In selectedElements
                 Me.DrillRig.AvailableHoleDiameters.Remove(e)
             Next
-            q.EnumerableEx.Grid_Refill(Me.BitDiameterGridControl, Me.DrillRig.AvailableHoleDiameters)
+            Common.EnumerableEx.Grid_Refill(Me.BitDiameterGridControl, Me.DrillRig.AvailableHoleDiameters)
             SortGridByDiameter()
         End If
     End Sub

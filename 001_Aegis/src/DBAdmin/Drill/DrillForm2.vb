@@ -152,7 +152,7 @@ Partial Public Class DrillForm2
         DataBindings.Add(PI_DOCUMENTTABNAME, rig, NameOf(rig.Name), True, DataSourceUpdateMode.OnPropertyChanged)
 
         InitializeGridControl()
-        q.EnumerableEx.Grid_Refill(BitDiameterGridControl, rig.AvailableHoleDiameters)
+        Common.EnumerableEx.Grid_Refill(BitDiameterGridControl, rig.AvailableHoleDiameters)
         SortGridByDiameter()
         LoadDumpConventionComboBox()
         LoadRotationConventionComboBox()

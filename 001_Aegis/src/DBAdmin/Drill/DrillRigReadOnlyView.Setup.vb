@@ -193,7 +193,7 @@ Partial Public Class DrillRigReadOnlyView
         drillRigGridControlBitDiameter.AdjustColumnWidth(DrillRigHoleDiameter.ColtNames.TimePerLength, columnWidth)
 
         ' Binds the rig's available hole diameters to the two columns added above.
-        q.EnumerableEx.Grid_Refill(Me.BitDiameterGridControl, Me.DrillRig.AvailableHoleDiameters)
+        Common.EnumerableEx.Grid_Refill(Me.BitDiameterGridControl, Me.DrillRig.AvailableHoleDiameters)
 
     End Sub
 

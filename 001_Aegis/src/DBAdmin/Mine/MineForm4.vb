@@ -90,8 +90,8 @@ Public Class MineForm4
         DisplayItem = item
         SetupMineLocationGrid()
         SetupMineContactGrid()
-        q.EnumerableEx.Grid_Refill(MineLocationGrid, item.Locations)
-        q.EnumerableEx.Grid_Refill(MineContactGrid, item.Contacts)
+        Common.EnumerableEx.Grid_Refill(MineLocationGrid, item.Locations)
+        Common.EnumerableEx.Grid_Refill(MineContactGrid, item.Contacts)
         MineNameTextbox.DataBindings.Add(New Binding("Text", item, NameOf(item.Name), True, DataSourceUpdateMode.OnPropertyChanged))
         MineIDTextBox.DataBindings.Add(New Binding(NameOf(MineIDTextBox.IntegerValue), item, NameOf(item.MineID)))
         DataBindings.Add(New Binding(PI_DOCUMENTTABNAME, item, NameOf(item.Name), True, DataSourceUpdateMode.OnPropertyChanged))
@@ -161,7 +161,7 @@ Public Class MineForm4
         ' Appends a blank location, then refreshes the grid from Mine.Locations so the new row
         ' appears.
         Mine.Locations.Add(New UUBase.Common.Core.MineLocation)
-        q.EnumerableEx.Grid_Refill(MineLocationGrid, Mine.Locations)
+        Common.EnumerableEx.Grid_Refill(MineLocationGrid, Mine.Locations)
     End Sub
 
     Private Sub LMS_DeleteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LMS_DeleteToolStripMenuItem.Click
@@ -174,7 +174,7 @@ Public Class MineForm4
             Mine.Locations.Remove(mineLocation)
         Next
 
-        q.EnumerableEx.Grid_Refill(MineLocationGrid, Mine.Locations)
+        Common.EnumerableEx.Grid_Refill(MineLocationGrid, Mine.Locations)
     End Sub
 
     Private Sub ContactContextMenuStrip_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContactContextMenuStrip.Opening
@@ -188,7 +188,7 @@ Public Class MineForm4
     Private Sub CMS_AddToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CMS_AddToolStripMenuItem.Click
         ' Appends a blank contact, then refreshes the grid from Mine.Contacts.
         Mine.Contacts.Add(New UUBase.Common.Core.MineContact)
-        q.EnumerableEx.Grid_Refill(MineContactGrid, Mine.Contacts)
+        Common.EnumerableEx.Grid_Refill(MineContactGrid, Mine.Contacts)
     End Sub
 
     Private Sub CMS_DeleteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CMS_DeleteToolStripMenuItem.Click
@@ -201,7 +201,7 @@ Public Class MineForm4
             Mine.Contacts.Remove(mineContact)
         Next
 
-        q.EnumerableEx.Grid_Refill(MineContactGrid, Mine.Contacts)
+        Common.EnumerableEx.Grid_Refill(MineContactGrid, Mine.Contacts)
     End Sub
 
     Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click

@@ -1,7 +1,7 @@
 Imports Aegis
 Imports System.ComponentModel
 
-Namespace Global.q
+Namespace Common
 Module EnumerableEx
 
     <Runtime.CompilerServices.Extension>
