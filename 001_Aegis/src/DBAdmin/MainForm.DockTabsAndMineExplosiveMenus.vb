@@ -9,7 +9,7 @@ Namespace DBAdmin
 Partial Public Class MainForm
     Inherits ChildFormSuperClass
 
-    Private square As CompressedFlatFileRepositoryService
+    Private fileRepository As CompressedFlatFileRepositoryService
 
     ''' <summary>
     ''' Documents in floating bars never become active here; only a docked bar's tab updates the
@@ -124,11 +124,11 @@ Partial Public Class MainForm
     Private Sub MinesAddToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles MinesAddToolStripMenuItem.Click
         Dim newMine As UUBase.Common.Core.Mine
 
-        newMine = AddItem(Of UUBase.Common.Core.Mine)(My.Resources.UI_Strings.str_New_Mine, square.Mines)
+        newMine = AddItem(Of UUBase.Common.Core.Mine)(My.Resources.UI_Strings.str_New_Mine, fileRepository.Mines)
         ' The item is added before the grid is rebound, so it is present when it is selected and
         ' shown.
-        square.Mines.Add(newMine)
-        Common.EnumerableEx.Grid_Refill(MinesNPGridControl, square.Mines)
+        fileRepository.Mines.Add(newMine)
+        Common.EnumerableEx.Grid_Refill(MinesNPGridControl, fileRepository.Mines)
         MinesNPGridControl.SelectElement(newMine)
         OpenItemForm(newMine)
 
@@ -139,9 +139,9 @@ Partial Public Class MainForm
         For Each elem As UUBase.Common.Core.Mine In elements
             ' Editors for the item are closed before it leaves the repository.
             CloseItemForm(elem)
-            square.Mines.Remove(elem)
+            fileRepository.Mines.Remove(elem)
         Next
-        Common.EnumerableEx.Grid_Refill(MinesNPGridControl, square.Mines)
+        Common.EnumerableEx.Grid_Refill(MinesNPGridControl, fileRepository.Mines)
 
     End Sub
     Private Sub MinesExportToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles MinesExportToolStripMenuItem.Click
@@ -152,8 +152,8 @@ Partial Public Class MainForm
         For Each item As UUBase.Common.Core.Mine In l
             ' One save dialog opens per selected mine. A cancelled dialog returns an empty path
             ' and skips only that mine.
-            Dim a = Aegis.Common.UserPrompts.SaveFileDialogPrompt(Me, My.Resources.UI_Strings.str_Export_Mine_As, extName, item.Name)
-            If Not String.IsNullOrEmpty(a) Then Export(item, a)
+            Dim fileName = Aegis.Common.UserPrompts.SaveFileDialogPrompt(Me, My.Resources.UI_Strings.str_Export_Mine_As, extName, item.Name)
+            If Not String.IsNullOrEmpty(fileName) Then Export(item, fileName)
         Next
 
     End Sub
@@ -169,11 +169,11 @@ Partial Public Class MainForm
 
         Dim newExplosive As UUBase.Common.Core.Explosive
 
-        newExplosive = AddItem(Of UUBase.Common.Core.Explosive)(My.Resources.UI_Strings.str_explosive1, square.Explosives)
-        square.Explosives.Add(newExplosive)
+        newExplosive = AddItem(Of UUBase.Common.Core.Explosive)(My.Resources.UI_Strings.str_explosive1, fileRepository.Explosives)
+        fileRepository.Explosives.Add(newExplosive)
 
 
-        Common.EnumerableEx.Grid_Refill(ExplosivesNPGridControl, square.Explosives)
+        Common.EnumerableEx.Grid_Refill(ExplosivesNPGridControl, fileRepository.Explosives)
         ExplosivesNPGridControl.SelectElement(newExplosive)
         OpenItemForm(newExplosive)
 
@@ -184,8 +184,8 @@ Partial Public Class MainForm
         Dim extName = String.Format(My.Resources.UI_Strings.str_Explosive_Data_File, ProjectConstants.ExplosiveFileExtension)
         For Each item As UUBase.Common.Core.Explosive In l
             ' One save dialog opens per selected explosive. An empty path skips that explosive.
-            Dim a = Aegis.Common.UserPrompts.SaveFileDialogPrompt(Me, My.Resources.UI_Strings.str_Export_Explosive_As, extName, item.Name)
-            If Not String.IsNullOrEmpty(a) Then Export(item, a)
+            Dim fileName = Aegis.Common.UserPrompts.SaveFileDialogPrompt(Me, My.Resources.UI_Strings.str_Export_Explosive_As, extName, item.Name)
+            If Not String.IsNullOrEmpty(fileName) Then Export(item, fileName)
         Next
 
     End Sub
@@ -196,9 +196,9 @@ Partial Public Class MainForm
         For Each elem As UUBase.Common.Core.Explosive In l
             ' Editors for the explosive are closed before it is removed.
             CloseItemForm(elem)
-            square.Explosives.Remove(elem)
+            fileRepository.Explosives.Remove(elem)
         Next
-        Common.EnumerableEx.Grid_Refill(ExplosivesNPGridControl, square.Explosives)
+        Common.EnumerableEx.Grid_Refill(ExplosivesNPGridControl, fileRepository.Explosives)
         ExplosivesNPGridControl.Refresh()
 
     End Sub
@@ -207,24 +207,24 @@ Partial Public Class MainForm
         Dim l = ExplosivesNPGridControl.SelectedElements
 
         For Each elem In l
-            Dim idx As PersistableRepository(Of UUBase.Common.Core.Explosive)
+            Dim explosives As PersistableRepository(Of UUBase.Common.Core.Explosive)
 
-            idx = square.Explosives
-            Dim exp As UUBase.Common.Core.Explosive
+            explosives = fileRepository.Explosives
+            Dim copy As UUBase.Common.Core.Explosive
 
             ' The maximum is taken again on each pass, so clones receive successive ids. For
             ' example, with ids 3, 5 and 7, two clones get 8 and then 9. Max throws on an empty
             ' sequence.
-            exp = CloneWithNewID(CType(elem, UUBase.Common.Core.Explosive), idx.Items().Select(Function(o) o.UniqueID).Max() + 1)
+            copy = CloneWithNewID(CType(elem, UUBase.Common.Core.Explosive), explosives.Items().Select(Function(o) o.UniqueID).Max() + 1)
 
             ' A clone is added only when CloneItem returns an item.
-            If exp IsNot Nothing Then
-                idx.Add(exp)
+            If copy IsNot Nothing Then
+                explosives.Add(copy)
             End If
 
 
         Next
-        Common.EnumerableEx.Grid_Refill(ExplosivesNPGridControl, square.Explosives)
+        Common.EnumerableEx.Grid_Refill(ExplosivesNPGridControl, fileRepository.Explosives)
 
 
     End Sub
@@ -240,10 +240,10 @@ Partial Public Class MainForm
 
         Dim newRock As Rock
 
-        newRock = AddItem(Of Rock)(My.Resources.UI_Strings.str_Rock, square.Rocks)
-        square.Rocks.Add(newRock)
+        newRock = AddItem(Of Rock)(My.Resources.UI_Strings.str_Rock, fileRepository.Rocks)
+        fileRepository.Rocks.Add(newRock)
 
-        Common.EnumerableEx.Grid_Refill(RocksNPGridControl, square.Rocks)
+        Common.EnumerableEx.Grid_Refill(RocksNPGridControl, fileRepository.Rocks)
         RocksNPGridControl.SelectElement(newRock)
         OpenItemForm(newRock)
 
@@ -255,8 +255,8 @@ Partial Public Class MainForm
 
         For Each item As Rock In l
             ' One save dialog opens per selected rock. An empty path skips that rock.
-            Dim a = Aegis.Common.UserPrompts.SaveFileDialogPrompt(Me, My.Resources.UI_Strings.str_Export_Rock_As, extName, item.Name)
-            If Not String.IsNullOrEmpty(a) Then Export(item, a)
+            Dim fileName = Aegis.Common.UserPrompts.SaveFileDialogPrompt(Me, My.Resources.UI_Strings.str_Export_Rock_As, extName, item.Name)
+            If Not String.IsNullOrEmpty(fileName) Then Export(item, fileName)
         Next
 
     End Sub

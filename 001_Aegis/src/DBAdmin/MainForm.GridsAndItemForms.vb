@@ -12,10 +12,10 @@ Partial Public Class MainForm
 
 
 #End Region
-	Dim aapd As CompressedFlatFileRepositoryService
-	Private aapl As StringAlignment
-	Private aapm As StringAlignment
-	Private aapn As StringAlignment
+	Dim compressedRepository As CompressedFlatFileRepositoryService
+	Private headerAlignment As StringAlignment
+	Private numberAlignment As StringAlignment
+	Private textAlignment As StringAlignment
 
 	''' <summary>
 	''' Each Setup method should run once per grid; a second call adds a second BeforeEdit handler
@@ -26,8 +26,8 @@ Partial Public Class MainForm
 
 		AddHandler grid.BeforeEdit, AddressOf OnGridBeforeEdit
 
-		grid.AddBindingColumn(My.Resources.UI_Strings.str_ID1, UUBase.Data.Core.MineField.ID, True, False, aapl, aapn, True)
-		grid.AddBindingColumn(My.Resources.UI_Strings.str_Name1, UUBase.Data.Core.MineField.Name, True, True, aapl, aapn, True)
+		grid.AddBindingColumn(My.Resources.UI_Strings.str_ID1, UUBase.Data.Core.MineField.ID, True, False, headerAlignment, textAlignment, True)
+		grid.AddBindingColumn(My.Resources.UI_Strings.str_Name1, UUBase.Data.Core.MineField.Name, True, True, headerAlignment, textAlignment, True)
 	End Sub
 
 	Private Sub SetupExplosivesGrid(ByVal grid As GridControl)
@@ -35,13 +35,13 @@ Partial Public Class MainForm
 
 		AddHandler grid.BeforeEdit, AddressOf OnGridBeforeEdit
 
-		grid.AddBindingColumn(My.Resources.UI_Strings.str_ID1, UUBase.Data.Core.Explosive.ID, True, False, aapl, aapn, True)
-		grid.AddBindingColumn(My.Resources.UI_Strings.str_Name1, UUBase.Data.Core.Explosive.Name, True, True, aapl, aapn, True)
+		grid.AddBindingColumn(My.Resources.UI_Strings.str_ID1, UUBase.Data.Core.Explosive.ID, True, False, headerAlignment, textAlignment, True)
+		grid.AddBindingColumn(My.Resources.UI_Strings.str_Name1, UUBase.Data.Core.Explosive.Name, True, True, headerAlignment, textAlignment, True)
 		' Grams per cubic centimetre and kilograms per cubic metre differ by a factor of 1000, so
 		' 1.2 g/cm³ corresponds to 1200 kg/m³. The rounding step is 0.01.
-		grid.AddUnitBindingColumn(My.Resources.UI_Strings.str_Density, UUBase.Data.Core.Explosive.Density, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.Nearest, 0.01), New UUBase.Common.Math.Units.DensityConverter(UUBase.Common.Math.Units.Density.unit.GramsPerCubicCentimetre, UUBase.Common.Math.Units.Density.unit.KilogramsPerCubicMetre), True, False, aapl, aapm, True, False)
+		grid.AddUnitBindingColumn(My.Resources.UI_Strings.str_Density, UUBase.Data.Core.Explosive.Density, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.Nearest, 0.01), New UUBase.Common.Math.Units.DensityConverter(UUBase.Common.Math.Units.Density.unit.GramsPerCubicCentimetre, UUBase.Common.Math.Units.Density.unit.KilogramsPerCubicMetre), True, False, headerAlignment, numberAlignment, True, False)
 		grid.AdjustColumnWidth(UUBase.Data.Core.Explosive.Density, 50)
-		grid.AddBindingColumn(My.Resources.UI_Strings.str_Supplier, UUBase.Data.Core.Explosive.Supplier, True, True, aapl, aapn, True)
+		grid.AddBindingColumn(My.Resources.UI_Strings.str_Supplier, UUBase.Data.Core.Explosive.Supplier, True, True, headerAlignment, textAlignment, True)
 		' Columns(1) is the second column added, Name; adding or reordering columns before it
 		' changes the sort key.
 		grid.ActualGridControl.PrimaryGrid.SetSort(grid.Columns(1))
@@ -52,8 +52,8 @@ Partial Public Class MainForm
 
 		AddHandler grid.BeforeEdit, AddressOf OnGridBeforeEdit
 
-		grid.AddBindingColumn(My.Resources.UI_Strings.str_ID1, UUBase.Data.Core.Primer.ID, True, False, aapl, aapn, True)
-		grid.AddBindingColumn(My.Resources.UI_Strings.str_Name1, UUBase.Data.Core.Primer.Name, True, True, aapl, aapn, True)
+		grid.AddBindingColumn(My.Resources.UI_Strings.str_ID1, UUBase.Data.Core.Primer.ID, True, False, headerAlignment, textAlignment, True)
+		grid.AddBindingColumn(My.Resources.UI_Strings.str_Name1, UUBase.Data.Core.Primer.Name, True, True, headerAlignment, textAlignment, True)
 		grid.ActualGridControl.PrimaryGrid.SetSort(grid.Columns(1))
 	End Sub
 
@@ -62,14 +62,14 @@ Partial Public Class MainForm
 
 		AddHandler grid.BeforeEdit, AddressOf OnGridBeforeEdit
 
-		grid.AddBindingColumn(My.Resources.UI_Strings.str_ID1, UUBase.Data.Core.Rock.ID, True, False, aapl, aapn, True)
-		grid.AddBindingColumn(My.Resources.UI_Strings.str_Name1, UUBase.Data.Core.Rock.Name, True, False, aapl, aapn, True)
+		grid.AddBindingColumn(My.Resources.UI_Strings.str_ID1, UUBase.Data.Core.Rock.ID, True, False, headerAlignment, textAlignment, True)
+		grid.AddBindingColumn(My.Resources.UI_Strings.str_Name1, UUBase.Data.Core.Rock.Name, True, False, headerAlignment, textAlignment, True)
 
 		' Kilograms and tonnes differ by a factor of 1000, so 2500 kg corresponds to 2.5 t. The
 		' rounding step is 0.1.
-		grid.AddUnitBindingColumn(My.Resources.UI_Strings.str_Weight, UUBase.Data.Core.Rock.Weight, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.Nearest, 0.1), New UUBase.Common.Math.Units.WeightConverter(UUBase.Common.Math.Units.Weight.unit.Kilograms, UUBase.Common.Math.Units.Weight.unit.Tonnes), True, True, aapl, aapm, True, False)
+		grid.AddUnitBindingColumn(My.Resources.UI_Strings.str_Weight, UUBase.Data.Core.Rock.Weight, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.Nearest, 0.1), New UUBase.Common.Math.Units.WeightConverter(UUBase.Common.Math.Units.Weight.unit.Kilograms, UUBase.Common.Math.Units.Weight.unit.Tonnes), True, True, headerAlignment, numberAlignment, True, False)
 
-		grid.AddBindingColumn(My.Resources.UI_Strings.str_Supplier, UUBase.Data.Core.Rock.Supplier, True, True, aapl, aapn, True)
+		grid.AddBindingColumn(My.Resources.UI_Strings.str_Supplier, UUBase.Data.Core.Rock.Supplier, True, True, headerAlignment, textAlignment, True)
 		grid.ActualGridControl.PrimaryGrid.SetSort(grid.Columns(1))
 	End Sub
 
@@ -78,9 +78,9 @@ Partial Public Class MainForm
 
 		AddHandler grid.BeforeEdit, AddressOf OnGridBeforeEdit
 
-		grid.AddBindingColumn(My.Resources.UI_Strings.str_ID1, UUBase.Data.Core.Detonator.ID, True, False, aapl, aapn, True)
-		grid.AddBindingColumn(My.Resources.UI_Strings.str_Name1, UUBase.Data.Core.Detonator.Name, True, False, aapl, aapn, True)
-		grid.AddBindingColumn(My.Resources.UI_Strings.str_Supplier, UUBase.Data.Core.Detonator.Supplier, True, True, aapl, aapn, True)
+		grid.AddBindingColumn(My.Resources.UI_Strings.str_ID1, UUBase.Data.Core.Detonator.ID, True, False, headerAlignment, textAlignment, True)
+		grid.AddBindingColumn(My.Resources.UI_Strings.str_Name1, UUBase.Data.Core.Detonator.Name, True, False, headerAlignment, textAlignment, True)
+		grid.AddBindingColumn(My.Resources.UI_Strings.str_Supplier, UUBase.Data.Core.Detonator.Supplier, True, True, headerAlignment, textAlignment, True)
 		grid.ActualGridControl.PrimaryGrid.SetSort(grid.Columns(1))
 	End Sub
 
@@ -90,9 +90,9 @@ Partial Public Class MainForm
 
 		AddHandler grid.BeforeEdit, AddressOf OnGridBeforeEdit
 
-		grid.AddBindingColumn(My.Resources.UI_Strings.str_ID1, UUBase.Data.Core.Primer.ID, True, False, aapl, aapn, True)
-		grid.AddBindingColumn(My.Resources.UI_Strings.str_Name1, UUBase.Data.Core.Primer.Name, True, False, aapl, aapn, True)
-		grid.AddBindingColumn(My.Resources.UI_Strings.str_Manufacturer, UUBase.Data.Core.Primer.Manufacturer, True, True, aapl, aapn, True)
+		grid.AddBindingColumn(My.Resources.UI_Strings.str_ID1, UUBase.Data.Core.Primer.ID, True, False, headerAlignment, textAlignment, True)
+		grid.AddBindingColumn(My.Resources.UI_Strings.str_Name1, UUBase.Data.Core.Primer.Name, True, False, headerAlignment, textAlignment, True)
+		grid.AddBindingColumn(My.Resources.UI_Strings.str_Manufacturer, UUBase.Data.Core.Primer.Manufacturer, True, True, headerAlignment, textAlignment, True)
 		grid.ActualGridControl.PrimaryGrid.SetSort(grid.Columns(1))
 	End Sub
 
@@ -142,7 +142,7 @@ Partial Public Class MainForm
 	Private Sub OpenItemForm(ByVal explosiveItem As UUBase.Common.Core.Explosive)
 		If explosiveItem IsNot Nothing Then
 			If ActivateOpenDocument(explosiveItem, GetType(Explosive.ExplosiveForm3)) Then Exit Sub
-			Dim explosiveForm = New Explosive.ExplosiveForm3(_global, explosiveItem, aapd.Suppliers, False, False)
+			Dim explosiveForm = New Explosive.ExplosiveForm3(_global, explosiveItem, compressedRepository.Suppliers, False, False)
 			explosiveForm.DisplayItem = explosiveItem
 			explosiveForm.DisplayBaseUnits = DisplayBaseUnits
 			explosiveForm.GridControl = Me.ExplosivesNPGridControl

@@ -20,28 +20,28 @@ Partial Public Class MainForm
             If Not IsNothing(_active_dock_container_item.Tag) AndAlso TypeOf _active_dock_container_item.Tag Is ITabbedDocument Then
                 Dim doc As ITabbedDocument = _active_dock_container_item.Tag
                 If TypeOf doc.DisplayItem Is ICoreEntity Then
-                    Dim guid As ICoreEntity = doc.DisplayItem
+                    Dim entity As ICoreEntity = doc.DisplayItem
 
                     ' The first matching type wins.
-                    If TypeOf guid Is UUBase.Common.Core.Mine Then
+                    If TypeOf entity Is UUBase.Common.Core.Mine Then
                         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_MINES_WINDOW)
                         Exit Sub
-                    ElseIf TypeOf guid Is Supplier Then
+                    ElseIf TypeOf entity Is Supplier Then
                         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_SUPPLIERS_WINDOW)
                         Exit Sub
-                    ElseIf TypeOf guid Is UUBase.Common.Core.Explosive Then
+                    ElseIf TypeOf entity Is UUBase.Common.Core.Explosive Then
                         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_EXPLOSIVE_WINDOW)
                         Exit Sub
-                    ElseIf TypeOf guid Is Rock Then
+                    ElseIf TypeOf entity Is Rock Then
                         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_ROCKS_WINDOW)
                         Exit Sub
-                    ElseIf TypeOf guid Is UUBase.Common.Core.Detonator Then
+                    ElseIf TypeOf entity Is UUBase.Common.Core.Detonator Then
                         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_DETONATORS_WINDOW)
                         Exit Sub
-                    ElseIf TypeOf guid Is UUBase.Common.Core.Primer Then
+                    ElseIf TypeOf entity Is UUBase.Common.Core.Primer Then
                         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_PRIMERS_WINDOW)
                         Exit Sub
-                    ElseIf TypeOf guid Is DrillRig Then
+                    ElseIf TypeOf entity Is DrillRig Then
                         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_DRILLS_WINDOW)
                         Exit Sub
                     Else

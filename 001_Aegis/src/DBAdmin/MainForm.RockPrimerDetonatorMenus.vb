@@ -202,11 +202,11 @@ Partial Public Class MainForm
             Dim repository = Me.flatFileRepositoryService.Detonators
             ' Same ID rule as rock cloning: the highest current ID plus one, recomputed after each
             ' added clone.
-            Dim newdecotrnator As UUBase.Common.Core.Detonator = CloneWithNewID(selectedDetonator, repository.Items.Max(Function(oa) oa.UniqueID) + 1)
+            Dim newDetonator As UUBase.Common.Core.Detonator = CloneWithNewID(selectedDetonator, repository.Items.Max(Function(oa) oa.UniqueID) + 1)
 
-            If newdecotrnator Is Nothing Then Continue For
+            If newDetonator Is Nothing Then Continue For
 
-            repository.Add(newdecotrnator)
+            repository.Add(newDetonator)
         Next
 
         Common.EnumerableEx.Grid_Refill(DetonatorsNPGridControl, Me.flatFileRepositoryService.Detonators)

@@ -19,13 +19,13 @@ Partial Public Class MainForm
     Private Function UpdateItem(Of T As {ICoreEntity, UUBase.Common.Core.Interfaces.IUnique})(ByVal item As T, ByVal repo As UUBase.Data.Core.IRepository(Of T)) As T
         ' The lookup key combines UniqueID and ID. GetItem returning Nothing is treated as "not in
         ' the database".
-        Dim indentifi As New UUBase.Data.Core.DisplayProviderIdentification(item.UniqueID, item.ID)
+        Dim identification As New UUBase.Data.Core.DisplayProviderIdentification(item.UniqueID, item.ID)
 
-        UpdateItem = repo.GetItem(indentifi)
+        UpdateItem = repo.GetItem(identification)
 
         If UpdateItem Is Nothing Then
             'i don't find it , may be it is new ,should add to db
-            Dim info As String = String.Format(My.Resources.UI_Strings.str_The_current_item_doesn_exist_in_the, indentifi.ID)
+            Dim info As String = String.Format(My.Resources.UI_Strings.str_The_current_item_doesn_exist_in_the, identification.ID)
             ' The default button is No (Button2), so pressing Enter does not add a record. If the
             ' user declines, the function returns Nothing and the caller must handle that.
             If System.Windows.Forms.MessageBox.Show(Me, info, My.Resources.UI_Strings.str_Aegis_New_Database_Item, System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Question, System.Windows.Forms.MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.Yes Then

@@ -119,7 +119,7 @@ Partial Public Class MainForm
         InitializeComponent()
         _global = globalSettings
         ' The pieces of this form name the one repository under several names.
-        Me.Repository = repository : m_CompressFRSRepo = repository : aapd = repository : square = repository
+        Me.Repository = repository : m_CompressFRSRepo = repository : compressedRepository = repository : fileRepository = repository
         flatFileRepositoryService = repository : RepositoryService = repository : _rfService = repository
         _gridToDisplay = grid
         _itemToDisplay = item
