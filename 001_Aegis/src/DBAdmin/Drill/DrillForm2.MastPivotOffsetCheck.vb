@@ -21,37 +21,37 @@ Namespace DBAdmin.Drill
         Implements ITabbedDocument
         Implements INotifyPropertyChanged
 
-        Partial Friend NotInheritable Class qc
-            Public zhb As UUBase.Common.Math.Rounding
-            Public zhc As DrillForm2
+        Partial Friend NotInheritable Class MastPivotOffsetCheck
+            Public OffsetRounding As UUBase.Common.Math.Rounding
+            Public OwnerForm As DrillForm2
 
             ''' <summary>
             ''' Validating handler for the pivot offset box. The sender must be a
             ''' UnitNumericDisplayTextbox, or DirectCast throws.
             ''' </summary>
-            Friend Sub zhd(sender As Object, e As CancelEventArgs)
+            Friend Sub ValidateOffset(sender As Object, e As CancelEventArgs)
                 Dim textbox As UnitNumericDisplayTextbox = DirectCast(sender, UnitNumericDisplayTextbox)
                 ' Abs also rejects negative offsets beyond the limit, and an offset of exactly
                 ' half the width passes. Example: a width of 3 gives a limit of 1.5, so an offset
                 ' of -1.6 is rejected.
-                If Math.Abs(textbox.Value) > zhc.MastWidthTextbox.Value / 2 Then
+                If Math.Abs(textbox.Value) > OwnerForm.MastWidthTextbox.Value / 2 Then
                     ' Values are held in metres and are converted to feet only for the message.
                     Dim converter As New LengthConverter(Length.Unit.Meter, Length.Unit.Foot)
-                    Dim roundingRule As UUBase.Common.Math.Rounding = zhb
-                    Dim maxText As String = If(zhc.DisplayBaseUnits,
-                        String.Format("", roundingRule.Round(zhc.DrillRig.MastWidth), My.Resources.UI_Strings.String3436),
-                        String.Format("", roundingRule.Round(converter.ConvertFromBase(zhc.DrillRig.MastWidth)), My.Resources.UI_Strings.str_ft1))
+                    Dim roundingRule As UUBase.Common.Math.Rounding = OffsetRounding
+                    Dim maxText As String = If(OwnerForm.DisplayBaseUnits,
+                        String.Format("", roundingRule.Round(OwnerForm.DrillRig.MastWidth), My.Resources.UI_Strings.String3436),
+                        String.Format("", roundingRule.Round(converter.ConvertFromBase(OwnerForm.DrillRig.MastWidth)), My.Resources.UI_Strings.str_ft1))
                     Dim offsetText As String
-                    If zhc.DisplayBaseUnits Then
+                    If OwnerForm.DisplayBaseUnits Then
                         offsetText = String.Format("", roundingRule.Round(textbox.Value), My.Resources.UI_Strings.String3436)
                     Else
                         offsetText = String.Format("", roundingRule.Round(converter.ConvertFromBase(textbox.Value)), My.Resources.UI_Strings.str_ft1)
                     End If
                     Dim message As String = String.Format(My.Resources.UI_Strings.str_The_mast_pivot_offset_has_to_be_value, offsetText, maxText)
-                    MessageBox.Show(zhc, message, My.Resources.UI_Strings.str_Mast_Pivot_Offset_Too_Large)
+                    MessageBox.Show(OwnerForm, message, My.Resources.UI_Strings.str_Mast_Pivot_Offset_Too_Large)
                     ' The saved offset replaces the typed value before Cancel, which keeps focus
                     ' in the field.
-                    textbox.Value = zhc.DrillRig.MastPivotOffset
+                    textbox.Value = OwnerForm.DrillRig.MastPivotOffset
                     e.Cancel = True
                 End If
             End Sub

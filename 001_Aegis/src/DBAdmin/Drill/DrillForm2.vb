@@ -159,8 +159,8 @@ Partial Public Class DrillForm2
         LoadFixedPivot()
 
         ' The mast pivot offset may not pass half the mast's width.
-        Dim offsetCheck As New qc With {.zhc = Me, .zhb = UUBase.Common.Math.Rounding.GetRoundingToNearestTenth()}
-        AddHandler MastPivotOffsetTextbox.Validating, AddressOf offsetCheck.zhd
+        Dim offsetCheck As New MastPivotOffsetCheck With {.OwnerForm = Me, .OffsetRounding = UUBase.Common.Math.Rounding.GetRoundingToNearestTenth()}
+        AddHandler MastPivotOffsetTextbox.Validating, AddressOf offsetCheck.ValidateOffset
     End Sub
 
     Private Sub SortGridByDiameter()
