@@ -22,7 +22,7 @@ Partial Public Class AngularConvention
         Dump = 1
     End Enum
 
-    Private aakq As ConventionNotation
+    Private helpNotation As ConventionNotation
 
     Private Sub ExportButton_Click(sender As System.Object, e As System.EventArgs) Handles ExportButton.Click
 
@@ -163,7 +163,7 @@ Partial Public Class AngularConvention
     End Sub
 
     Private Sub AngularConvention_HelpButtonClicked(sender As System.Object, e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
-        Dim notation As ConventionNotation = aakq
+        Dim notation As ConventionNotation = helpNotation
 
         ' Any value other than the two defined notations opens the general help instead of a
         ' specific topic.

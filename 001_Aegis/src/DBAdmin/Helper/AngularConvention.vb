@@ -60,7 +60,7 @@ Namespace DBAdmin.Helper
             CurrentAngularConvention = angularConverter
             converter = angularConverter
             notation = conventionNotation
-            aakq = conventionNotation
+            helpNotation = conventionNotation
             FillControlsData()
         End Sub
 
