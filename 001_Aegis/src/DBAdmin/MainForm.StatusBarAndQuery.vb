@@ -173,17 +173,15 @@ Partial Public Class MainForm
         Me.SetupDetonatorsGrid(Me.DetonatorsNPGridControl)
         Me.SetupDrillRigsGrid(Me.DrillRigsNPGridControl)
 
-        ' Each DirectCast throws InvalidCastException if the repository property is not the
-        ' matching IRepository(Of T).
-        Common.EnumerableEx.Grid_Refill(Me.MinesNPGridControl, DirectCast(Me.m_CompressFRSRepo.Mines, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Mine)))
+        Common.EnumerableEx.Grid_Refill(Me.MinesNPGridControl, Me.m_CompressFRSRepo.Mines)
 
-        Common.EnumerableEx.Grid_Refill(Me.ExplosivesNPGridControl, DirectCast(Me.m_CompressFRSRepo.Explosives, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Explosive)))
+        Common.EnumerableEx.Grid_Refill(Me.ExplosivesNPGridControl, Me.m_CompressFRSRepo.Explosives)
 
-        Common.EnumerableEx.Grid_Refill(Me.RocksNPGridControl, DirectCast(Me.m_CompressFRSRepo.Rocks, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Rock)))
+        Common.EnumerableEx.Grid_Refill(Me.RocksNPGridControl, Me.m_CompressFRSRepo.Rocks)
 
-        Common.EnumerableEx.Grid_Refill(Me.PrimersNPGridControl, DirectCast(Me.m_CompressFRSRepo.Primers, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Primer)))
-        Common.EnumerableEx.Grid_Refill(Me.DetonatorsNPGridControl, DirectCast(Me.m_CompressFRSRepo.Detonators, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.Detonator)))
-        Common.EnumerableEx.Grid_Refill(Me.DrillRigsNPGridControl, DirectCast(Me.m_CompressFRSRepo.DrillRigs, UUBase.Data.Core.IRepository(Of UUBase.Common.Core.DrillRig)))
+        Common.EnumerableEx.Grid_Refill(Me.PrimersNPGridControl, Me.m_CompressFRSRepo.Primers)
+        Common.EnumerableEx.Grid_Refill(Me.DetonatorsNPGridControl, Me.m_CompressFRSRepo.Detonators)
+        Common.EnumerableEx.Grid_Refill(Me.DrillRigsNPGridControl, Me.m_CompressFRSRepo.DrillRigs)
 
     End Sub
 #End Region
