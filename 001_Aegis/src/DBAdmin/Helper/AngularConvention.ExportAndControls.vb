@@ -42,7 +42,7 @@ Partial Public Class AngularConvention
             ' FileMode.Create overwrites an existing file. The compressed data is complete only
             ' once the Using block disposes the GZipStream, which also closes the FileStream.
             Using zipFileStream As New System.IO.Compression.GZipStream(New System.IO.FileStream(targetFile, IO.FileMode.Create), IO.Compression.CompressionMode.Compress)
-                Me.CurrentAngularConvention.Write(zipFileStream, CType(1000, calmeZo.Aegis.Base.Version))
+                Me.CurrentAngularConvention.Write(zipFileStream, calmeZo.Aegis.Base.Version.MostRecent)
             End Using
         End If
 
