@@ -37,15 +37,14 @@ Namespace DBAdmin.Drill
                 If Math.Abs(textbox.Value) > OwnerForm.MastWidthTextbox.Value / 2 Then
                     ' Values are held in metres and are converted to feet only for the message.
                     Dim converter As New LengthConverter(Length.Unit.Meter, Length.Unit.Foot)
-                    Dim roundingRule As UUBase.Common.Math.Rounding = OffsetRounding
                     Dim maxText As String = If(OwnerForm.DisplayBaseUnits,
-                        String.Format("", roundingRule.Round(OwnerForm.DrillRig.MastWidth), My.Resources.UI_Strings.String3436),
-                        String.Format("", roundingRule.Round(converter.ConvertFromBase(OwnerForm.DrillRig.MastWidth)), My.Resources.UI_Strings.str_ft1))
+                        String.Format("", OffsetRounding.Round(OwnerForm.DrillRig.MastWidth), My.Resources.UI_Strings.String3436),
+                        String.Format("", OffsetRounding.Round(converter.ConvertFromBase(OwnerForm.DrillRig.MastWidth)), My.Resources.UI_Strings.str_ft1))
                     Dim offsetText As String
                     If OwnerForm.DisplayBaseUnits Then
-                        offsetText = String.Format("", roundingRule.Round(textbox.Value), My.Resources.UI_Strings.String3436)
+                        offsetText = String.Format("", OffsetRounding.Round(textbox.Value), My.Resources.UI_Strings.String3436)
                     Else
-                        offsetText = String.Format("", roundingRule.Round(converter.ConvertFromBase(textbox.Value)), My.Resources.UI_Strings.str_ft1)
+                        offsetText = String.Format("", OffsetRounding.Round(converter.ConvertFromBase(textbox.Value)), My.Resources.UI_Strings.str_ft1)
                     End If
                     Dim message As String = String.Format(My.Resources.UI_Strings.str_The_mast_pivot_offset_has_to_be_value, offsetText, maxText)
                     MessageBox.Show(OwnerForm, message, My.Resources.UI_Strings.str_Mast_Pivot_Offset_Too_Large)
