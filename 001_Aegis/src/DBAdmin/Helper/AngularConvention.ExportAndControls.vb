@@ -163,11 +163,10 @@ Partial Public Class AngularConvention
     End Sub
 
     Private Sub AngularConvention_HelpButtonClicked(sender As System.Object, e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
-        Dim notation As ConventionNotation = helpNotation
 
         ' Any value other than the two defined notations opens the general help instead of a
         ' specific topic.
-        Select Case notation
+        Select Case helpNotation
             Case ConventionNotation.Rotation
                 AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_ROTATION_CONVENTION_WINDOW)
             Case ConventionNotation.Dump
