@@ -152,15 +152,15 @@ Partial Public Class DrillForm2
         DataBindings.Add(PI_DOCUMENTTABNAME, rig, NameOf(rig.Name), True, DataSourceUpdateMode.OnPropertyChanged)
 
         InitializeGridControl()
-        q.EnumerableEx.Grid_Refill(BitDiameterGridControl, rig.AvailableHoleDiameters)
+        Common.EnumerableEx.Grid_Refill(BitDiameterGridControl, rig.AvailableHoleDiameters)
         SortGridByDiameter()
         LoadDumpConventionComboBox()
         LoadRotationConventionComboBox()
         LoadFixedPivot()
 
         ' The mast pivot offset may not pass half the mast's width.
-        Dim offsetCheck As New qc With {.zhc = Me, .zhb = UUBase.Common.Math.Rounding.GetRoundingToNearestTenth()}
-        AddHandler MastPivotOffsetTextbox.Validating, AddressOf offsetCheck.zhd
+        Dim offsetCheck As New MastPivotOffsetCheck With {.OwnerForm = Me, .OffsetRounding = UUBase.Common.Math.Rounding.GetRoundingToNearestTenth()}
+        AddHandler MastPivotOffsetTextbox.Validating, AddressOf offsetCheck.ValidateOffset
     End Sub
 
     Private Sub SortGridByDiameter()

@@ -22,7 +22,7 @@ Partial Public Class AngularConvention
         Dump = 1
     End Enum
 
-    Private aakq As ConventionNotation
+    Private helpNotation As ConventionNotation
 
     Private Sub ExportButton_Click(sender As System.Object, e As System.EventArgs) Handles ExportButton.Click
 
@@ -42,7 +42,7 @@ Partial Public Class AngularConvention
             ' FileMode.Create overwrites an existing file. The compressed data is complete only
             ' once the Using block disposes the GZipStream, which also closes the FileStream.
             Using zipFileStream As New System.IO.Compression.GZipStream(New System.IO.FileStream(targetFile, IO.FileMode.Create), IO.Compression.CompressionMode.Compress)
-                Me.CurrentAngularConvention.Write(zipFileStream, CType(1000, calmeZo.Aegis.Base.Version))
+                Me.CurrentAngularConvention.Write(zipFileStream, calmeZo.Aegis.Base.Version.MostRecent)
             End Using
         End If
 
@@ -163,11 +163,10 @@ Partial Public Class AngularConvention
     End Sub
 
     Private Sub AngularConvention_HelpButtonClicked(sender As System.Object, e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
-        Dim notation As ConventionNotation = aakq
 
         ' Any value other than the two defined notations opens the general help instead of a
         ' specific topic.
-        Select Case notation
+        Select Case helpNotation
             Case ConventionNotation.Rotation
                 AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_ROTATION_CONVENTION_WINDOW)
             Case ConventionNotation.Dump
