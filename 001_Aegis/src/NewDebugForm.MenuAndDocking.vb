@@ -13,12 +13,12 @@ Partial Public Class NewDebugForm
 
 #Region "Fields"
 
-    Private qms As System.Drawing.Font
-    Private qmt As System.Drawing.Font
+    Private topGroupFont As System.Drawing.Font
+    Private nestedGroupFont As System.Drawing.Font
     Private qnk As UUBase.Licensing.Entities.Milarex.VulcanLicense
     Private qnm As UUBase.Licensing.Entities.Milarex.VulcanLicenseCheckWorker
-    Private qnn As System.Collections.Generic.Dictionary(Of String, System.Collections.Generic.List(Of DevComponents.DotNetBar.BaseItem))
-    Private qno As Boolean
+    Private debugGroups As System.Collections.Generic.Dictionary(Of String, System.Collections.Generic.List(Of DevComponents.DotNetBar.BaseItem))
+    Private keepPreviewFormsOpen As Boolean
 
 #End Region
 
@@ -56,10 +56,10 @@ Partial Public Class NewDebugForm
     Private Sub qty(form As Form)
         ' if docking is enabled, dock the form inside the preview panel,
         ' otherwise show the form as standalone window
-        AddHandler form.FormClosing, AddressOf qup
+        AddHandler form.FormClosing, AddressOf PreviewForm_FormClosing
 
         ' The handler is attached before either branch, so docked and standalone forms both report
-        ' closing through qup.
+        ' closing through PreviewForm_FormClosing.
         If m_autoDockForms Then
             ' A Form must stop being top-level before it can be added to another control's
             ' Controls collection. Otherwise Add throws ArgumentException.
@@ -87,12 +87,12 @@ Partial Public Class NewDebugForm
             For Each obj As Object In item_panel_debug.Items
                 item = TryCast(obj, ButtonItem)
                 If item IsNot Nothing Then
-                    qua(item, button)
+                    UncheckItems(item, button)
                 End If
             Next
-            ' Unless qno is set, unchecking also closes every form docked in the preview panel.
-            If Not qno Then
-                qub()
+            ' Unless keepPreviewFormsOpen is set, unchecking also closes every form docked in the preview panel.
+            If Not keepPreviewFormsOpen Then
+                ClosePreviewForms()
             End If
         End If
     End Sub
@@ -102,7 +102,7 @@ Partial Public Class NewDebugForm
     ''' Recursively uncheck items
     ''' </summary>
     ''' <param name="button"></param>
-    Private Sub qua(item As ButtonItem, button As ButtonItem)
+    Private Sub UncheckItems(item As ButtonItem, button As ButtonItem)
         Dim subItem As ButtonItem = Nothing
 
         ' but don't touch the given button itself
@@ -115,13 +115,13 @@ Partial Public Class NewDebugForm
             For Each obj As Object In item.SubItems
                 subItem = TryCast(obj, ButtonItem)
                 If subItem IsNot Nothing Then
-                    qua(subItem, button)
+                    UncheckItems(subItem, button)
                 End If
             Next
         End If
     End Sub
 
-    Private Sub qub()
+    Private Sub ClosePreviewForms()
         Dim previewForm As Form = Nothing
 
         For Each obj As Object In panel_preview.Controls
@@ -177,8 +177,8 @@ Partial Public Class NewDebugForm
         Dim header As DevComponents.DotNetBar.LabelItem
 
         header = New DevComponents.DotNetBar.LabelItem(String.Format(My.Resources.UI_Strings.str_MenuItem_StringFormat, "", text), text)
-        ' Nested group labels use qmt. Top-level group labels built in qug use qms instead.
-        header.Font = qmt
+        ' Nested group labels use nestedGroupFont. Top-level group labels built in qug use topGroupFont instead.
+        header.Font = nestedGroupFont
         header.BackColor = Color.LightGray
         parent.SubItems.Add(header)
     End Sub
@@ -187,7 +187,7 @@ Partial Public Class NewDebugForm
     ''' <summary>
     ''' Clear the control 
     ''' </summary>
-    Private Sub quf()
+    Private Sub UndockPreviewForm()
         ' show the docked form as standalone window again
         If panel_preview.Controls.Count > 0 AndAlso TypeOf panel_preview.Controls.Item(0) Is Form Then
             Dim previewForm As Form = CType(panel_preview.Controls.Item(0), Form)
@@ -204,24 +204,24 @@ Partial Public Class NewDebugForm
     Private Sub qug(group As String, button As ButtonItem)
         ' The first button of a group creates its list with the header label at index 0, so the
         ' header always precedes the buttons. Later buttons are appended in call order, and
-        ' duplicates are not checked. qnn must exist before the first call.
-        If qnn.ContainsKey(group) Then
-            qnn(group).Add(button)
+        ' duplicates are not checked. debugGroups must exist before the first call.
+        If debugGroups.ContainsKey(group) Then
+            debugGroups(group).Add(button)
         Else
             ' need initial creation
             Dim items As New List(Of DevComponents.DotNetBar.BaseItem)
             Dim header As DevComponents.DotNetBar.LabelItem
             header = New DevComponents.DotNetBar.LabelItem(String.Format(My.Resources.UI_Strings.str_MenuItem_StringFormat, "", group), group)
-            header.Font = qms
+            header.Font = topGroupFont
             items.Add(header)
             items.Add(button)
-            qnn.Add(group, items)
+            debugGroups.Add(group, items)
         End If
     End Sub
 
-    Private Sub quh()
+    Private Sub AddGroupsToPanel()
 
-        For Each pair As System.Collections.Generic.KeyValuePair(Of String, System.Collections.Generic.List(Of DevComponents.DotNetBar.BaseItem)) In qnn
+        For Each pair As System.Collections.Generic.KeyValuePair(Of String, System.Collections.Generic.List(Of DevComponents.DotNetBar.BaseItem)) In debugGroups
 
             ' Each group's list is added header first, then its buttons. The panel is not cleared
             ' here, so every call adds all groups again.
@@ -229,21 +229,21 @@ Partial Public Class NewDebugForm
         Next
     End Sub
 
-    Private Sub qui()
+    Private Sub AddDrawingsGroup()
         ' group header
         Dim header As DevComponents.DotNetBar.ButtonItem = qud("")
         ' autoCheck is False, so these test buttons do not stay checked after a click.
-        que(header, "DrawingsImportExport", AddressOf quj, False)
-        que(header, "Compile", AddressOf quk, False)
-        que(header, "Test", AddressOf qul, False)
-        que(header, "Validate", AddressOf qum, False)
-        que(header, "Solid Generator", AddressOf qun, False)
+        que(header, "DrawingsImportExport", AddressOf DrawingsImportExport_Click, False)
+        que(header, "Compile", AddressOf Compile_Click, False)
+        que(header, "Test", AddressOf Test_Click, False)
+        que(header, "Validate", AddressOf Validate_Click, False)
+        que(header, "Solid Generator", AddressOf SolidGenerator_Click, False)
         ' The submenu button has empty text. It is shown under the "Drawings" label that qug
         ' creates.
         qug("Drawings", header)
     End Sub
 
-    Private Sub quj(sender As Object, e As EventArgs)
+    Private Sub DrawingsImportExport_Click(sender As Object, e As EventArgs)
         Dim text As String, caption As String
 
         text = ""
@@ -259,7 +259,7 @@ Partial Public Class NewDebugForm
         )
     End Sub
 
-    Private Sub quk(sender As Object, e As EventArgs)
+    Private Sub Compile_Click(sender As Object, e As EventArgs)
         Dim openLocationAction As Func(Of CustomActionResult)
         Dim saveAsAction As Func(Of CustomActionResult)
         Dim defaultAction As Func(Of CustomActionResult)
@@ -267,9 +267,9 @@ Partial Public Class NewDebugForm
         Dim text As String
         Dim message As String
 
-        openLocationAction = AddressOf qux
-        saveAsAction = AddressOf quy
-        defaultAction = AddressOf qye
+        openLocationAction = AddressOf OpenLocationResult
+        saveAsAction = AddressOf SaveAsResult
+        defaultAction = AddressOf DefaultResult
 
         buttons = New List(Of calmeZo.UI.Controls.Buttons.CustomButtonDefinition)
         buttons.Add(New CustomButtonDefinition(
@@ -304,15 +304,15 @@ Partial Public Class NewDebugForm
         )
     End Sub
 
-    Private Sub qul(sender As Object, e As EventArgs)
+    Private Sub Test_Click(sender As Object, e As EventArgs)
         Dim okAction As Func(Of CustomActionResult)
         Dim cancelAction As Func(Of CustomActionResult)
         Dim okButton As CustomButtonDefinition
         Dim cancelButton As CustomButtonDefinition
         Dim openButton As CustomButtonDefinition
 
-        okAction = AddressOf qyf
-        cancelAction = AddressOf qyg
+        okAction = AddressOf VerifierOkResult
+        cancelAction = AddressOf VerifierCancelResult
         okButton = New CustomButtonDefinition(
             My.Resources.UI_Strings.str_OK, okAction)
         cancelButton = New CustomButtonDefinition(
@@ -338,7 +338,7 @@ Partial Public Class NewDebugForm
         )
     End Sub
 
-    Private Sub qum(sender As Object, e As EventArgs)
+    Private Sub Validate_Click(sender As Object, e As EventArgs)
         ' ask if we can close current test object
         ' close object only if unsafed changes will be ignored
         Dim result As calmeZo.UI.Controls.Dialogs.CustomActionResult
@@ -358,7 +358,7 @@ Partial Public Class NewDebugForm
         End If
     End Sub
 
-    Private Sub qun(sender As Object, e As EventArgs)
+    Private Sub SolidGenerator_Click(sender As Object, e As EventArgs)
         Dim result As calmeZo.UI.Controls.Dialogs.CustomActionResult
 
         ' close last file
@@ -375,7 +375,7 @@ Partial Public Class NewDebugForm
         End If
     End Sub
 
-    Private Sub quo(sender As Object, e As EventArgs)
+    Private Sub CloseForm_Click(sender As Object, e As EventArgs)
         Me.Close()
     End Sub
 
@@ -383,7 +383,7 @@ Partial Public Class NewDebugForm
 #Region "Handlers of the tools above"
 
     ''' <summary>A form shown in the preview panel that closes leaves the panel.</summary>
-    Private Sub qup(sender As Object, e As FormClosingEventArgs)
+    Private Sub PreviewForm_FormClosing(sender As Object, e As FormClosingEventArgs)
         Dim form As Form = TryCast(sender, Form)
         If form IsNot Nothing AndAlso panel_preview.Controls.Contains(form) Then
             panel_preview.Controls.Remove(form)
@@ -409,27 +409,27 @@ Partial Public Class NewDebugForm
     End Sub
 
     ''' <summary>The message box test's "open location" button: the box stays open.</summary>
-    Private Function qux() As CustomActionResult
+    Private Function OpenLocationResult() As CustomActionResult
         Return New CustomActionResult(False)
     End Function
 
     ''' <summary>The message box test's "save as" button: the box closes with SaveAs.</summary>
-    Private Function quy() As CustomActionResult
+    Private Function SaveAsResult() As CustomActionResult
         Return New CustomActionResult(True, ButtonPressed.SaveAs)
     End Function
 
     ''' <summary>The message box test's default action: the box closes.</summary>
-    Private Function qye() As CustomActionResult
+    Private Function DefaultResult() As CustomActionResult
         Return New CustomActionResult(True)
     End Function
 
     ''' <summary>The verifier test's OK button: the box closes with Ok.</summary>
-    Private Function qyf() As CustomActionResult
+    Private Function VerifierOkResult() As CustomActionResult
         Return New CustomActionResult(True, ButtonPressed.Ok)
     End Function
 
     ''' <summary>The verifier test's Cancel button: the box closes with Cancel.</summary>
-    Private Function qyg() As CustomActionResult
+    Private Function VerifierCancelResult() As CustomActionResult
         Return New CustomActionResult(True, ButtonPressed.Cancel)
     End Function
 

@@ -17,38 +17,38 @@ Partial Public Class NewDebugForm
         m_stateManager = stateManager
         m_viewport = cadViewport
         m_repositoryService = repository
-        qms = New Font(Font, FontStyle.Bold)
-        qmt = New Font(Font, FontStyle.Italic)
-        qnn = New Dictionary(Of String, List(Of BaseItem))
+        topGroupFont = New Font(Font, FontStyle.Bold)
+        nestedGroupFont = New Font(Font, FontStyle.Italic)
+        debugGroups = New Dictionary(Of String, List(Of BaseItem))
         ' The toolbar's dock button (checked in the designer) sets whether tool forms dock.
         m_autoDockForms = btn_dock_forms.Checked
-        qui()
+        AddDrawingsGroup()
         AddLicensingTestButtons()
-        quh()
+        AddGroupsToPanel()
     End Sub
 
     ''' <summary>
     ''' The dock button: whether tool forms open docked in the preview panel (qty) rather than as their
-    ''' own windows. Turned off, a docked form is shown as its own window again (quf).
+    ''' own windows. Turned off, a docked form is shown as its own window again (UndockPreviewForm).
     ''' </summary>
     Private Sub btn_dock_forms_CheckedChanged(sender As Object, e As EventArgs) Handles btn_dock_forms.CheckedChanged
         If btn_dock_forms.Checked <> m_autoDockForms Then
             m_autoDockForms = btn_dock_forms.Checked
             If Not m_autoDockForms Then
-                quf()
+                UndockPreviewForm()
             End If
             Me.OnPropertyChanged(PI_AUTO_DOCK_FORMS)
         End If
     End Sub
 
-    ''' <summary>Pull: the form docked in the preview panel opens as its own window again (quf); the debug window stays.</summary>
+    ''' <summary>Pull: the form docked in the preview panel opens as its own window again (UndockPreviewForm); the debug window stays.</summary>
     Private Sub btn_pull_form_no_close_Click(sender As Object, e As EventArgs) Handles btn_pull_form_no_close.Click
-        quf()
+        UndockPreviewForm()
     End Sub
 
     ''' <summary>Pull and close: the docked form opens as its own window again and the debug window closes.</summary>
     Private Sub btn_pull_n_close_Click(sender As Object, e As EventArgs) Handles btn_pull_n_close.Click
-        quf()
+        UndockPreviewForm()
         Close()
     End Sub
 
