@@ -23,7 +23,7 @@ Partial Public Class NewDebugForm
     ''' Writes one DXF file per ring of the active ring set, each holding every hole as a
     ''' pivot-to-toe line and the tunnel outline as one closed polyline.
     ''' </summary>
-    Private Sub qsi(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ExportRingDxfFiles(ByVal sender As Object, ByVal e As EventArgs)
         If k.agb.awqb(3112) Then Exit Sub
         Dim rs As RingSet = _global.ActiveProject.ActiveScenario.ActiveRingSet
         Dim stope As New IREDES.Core.Stope(rs.ID)
@@ -94,7 +94,7 @@ Partial Public Class NewDebugForm
     ''' Lists each hole of the selected ring and its polyline points. The surveyed line is used when
     ''' present, otherwise the planned one.
     ''' </summary>
-    Private Sub qsk(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ListSelectedRingHolePoints(ByVal sender As Object, ByVal e As EventArgs)
         If Not k.agb.awqb(3116) Then Exit Sub
         If _global.ActiveProject.ActiveScenario.ActiveRingSet Is Nothing Then Exit Sub
         Dim rs As RingSet = _global.ActiveProject.ActiveScenario.ActiveRingSet
@@ -127,7 +127,7 @@ Partial Public Class NewDebugForm
         output.RichTextBox1.Text = sb.ToString
     End Sub
 
-    Private Sub qsl(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ToggleHoleReferencePoint(ByVal sender As Object, ByVal e As EventArgs)
         ' The flag is set through the type, so the change applies to every HoleLayoutControl, not
         ' just one view.
         HoleLayoutControl.DebugShowReferencePoint = Not HoleLayoutControl.DebugShowReferencePoint
@@ -139,35 +139,35 @@ Partial Public Class NewDebugForm
         output.RichTextBox1.Text = k.agb.awqd(40116) + If(HoleLayoutControl.DebugShowReferencePoint, k.agb.awqd(40124), k.agb.awqd(40120))
     End Sub
 
-    Private Sub qsm(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ShowDistanceBetweenPolylinesForm(ByVal sender As Object, ByVal e As EventArgs)
         Me.qtz(sender)
         Me.panel_preview.Controls.Clear()
         Dim frm As Form = New DistanceBetween2PolylinesForm(_global)
         Me.qty(frm)
     End Sub
 
-    Private Sub qsn(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ShowCostModelManager(ByVal sender As Object, ByVal e As EventArgs)
         Me.qtz(sender)
         Me.panel_preview.Controls.Clear()
         Dim frm As Form = New CostModelManager(_global)
         Me.qty(frm)
     End Sub
 
-    Private Sub qso(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ShowCopyActiveRingForm(ByVal sender As Object, ByVal e As EventArgs)
         Me.qtz(sender)
         Me.panel_preview.Controls.Clear()
         Dim frm As New CopyActiveRing2(_global, False)
         Me.qty(frm)
     End Sub
 
-    Private Sub qsp(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ShowUnitConversionTest(ByVal sender As Object, ByVal e As EventArgs)
         Me.qtz(sender)
         Me.panel_preview.Controls.Clear()
         Dim frm As Form = New UnitConversionTest(_global)
         Me.qty(frm)
     End Sub
 
-    Private Sub qsq(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ShowDelimitedInputTest(ByVal sender As Object, ByVal e As EventArgs)
         Me.qtz(sender)
         Me.panel_preview.Controls.Clear()
         Dim frm As Form = New SimpleDelimitedInputTestForm(_global)
@@ -178,7 +178,7 @@ Partial Public Class NewDebugForm
     ''' Reports the selected hole's angles against an east plane, a north plane and the ring's own
     ''' plane, plus its tilt. All are computed in radians and shown in degrees to two decimals.
     ''' </summary>
-    Private Sub qsr(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ReportSelectedHoleAngles(ByVal sender As Object, ByVal e As EventArgs)
         Dim output As BasicDebugOutputControl
         Dim tiltAngle As Double
         Dim eastPlane As Plane3
@@ -217,19 +217,19 @@ Partial Public Class NewDebugForm
         output.RichTextBox1.Text &= String.Format(k.agb.awqd(40144), Environment.NewLine, holeId, UUBase.Common.Math.Angles.Radians2Degrees(tiltAngle).FormatDecimal(2, True), k.agb.awqd(40132))
     End Sub
 
-    Private Sub qss(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ClearPreview(ByVal sender As Object, ByVal e As EventArgs)
         Me.qtz(sender)
         Me.panel_preview.Controls.Clear()
     End Sub
 
-    Private Sub qst(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ShowPlanViewGridSettings(ByVal sender As Object, ByVal e As EventArgs)
         Me.qtz(sender)
         Me.panel_preview.Controls.Clear()
         Dim frm As New OriginGridSettingsForm(_global, _global.ActiveProject.ActiveScenario.ActiveRingSet.DisplaySettings.PlanViewDisplaySettings.GridDisplaySettings)
         Me.qty(frm)
     End Sub
 
-    Private Sub qsu(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ShowAutomaticBehaviorSettings(ByVal sender As Object, ByVal e As EventArgs)
         Me.qtz(sender)
         Me.panel_preview.Controls.Clear()
         Dim frm As New AutomaticBehaviorSettingsForm(_global, _global.ActiveProject.DisplaySettings.AutomaticBehaviorSettings)
@@ -240,7 +240,7 @@ Partial Public Class NewDebugForm
     ''' Reverses the plane of the interaction object's active ring entity. This may be a different
     ''' entity from the ring set's selected ring used elsewhere on this page.
     ''' </summary>
-    Private Sub qsv(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ReverseActiveRingPlane(ByVal sender As Object, ByVal e As EventArgs)
         If Not k.agb.awqb(3124) Then Exit Sub
         Me.panel_preview.Controls.Clear()
         Dim output As New BasicDebugOutputControl
