@@ -9,7 +9,7 @@ Imports UUBase.Common.IO
 Partial Public Class slot_blast
     Inherits Form
 
-    Private orv As Scenario
+    Private blastScenario As Scenario
 
     Private Sub ClearCharges(ByVal holes As List(Of Hole), ByVal slots As List(Of Slot), ByVal force_update_charges As Boolean)
 
@@ -245,8 +245,8 @@ Partial Public Class slot_blast
     Private Function CreateBlast(ByVal holes As List(Of Hole), ByVal slots As List(Of Slot)) As Blast
 
         ' The blast is added to the scenario before its Index is used to stamp charges.
-        Dim blast As New Blast(ScenarioExtensions.GetUniqueBlastName(orv))
-        orv.Blasts.Add(blast)
+        Dim blast As New Blast(ScenarioExtensions.GetUniqueBlastName(blastScenario))
+        blastScenario.Blasts.Add(blast)
 
         ' Timing comes from the priming points set when the charges were made.
         blast.AutomaticTiming = False

@@ -17,9 +17,9 @@ Imports Aegis.Extensions
 Partial Public Class slot_blast
     Inherits Form
 
-    Private orx As CancellationTokenSource
-    Private ory As String
-    Private orz As Integer
+    Private meshingCancellation As CancellationTokenSource
+    Private lastProgressMessage As String
+    Private lastProgressPercent As Integer
 
 #Region "Compute Models"
 
@@ -82,17 +82,17 @@ Partial Public Class slot_blast
         ProgressBar1.Value = 0
         ' Cancelling the previous token source stops a run that is still going. DoEvents lets the
         ' restart text paint first.
-        If orx IsNot Nothing Then
+        If meshingCancellation IsNot Nothing Then
             ProgressBar1.Text = My.Resources.UI_Strings.str_Restarting
             System.Windows.Forms.Application.DoEvents()
-            If orx IsNot Nothing Then
-                orx.Cancel() 'cancel the previous run if it is still in process
+            If meshingCancellation IsNot Nothing Then
+                meshingCancellation.Cancel() 'cancel the previous run if it is still in process
             End If
         End If
 
         Dim bb As New LineSegmentsBoundingBox(lsl)
         Dim context As SynchronizationContext = SynchronizationContext.Current
-        orx = New CancellationTokenSource()
+        meshingCancellation = New CancellationTokenSource()
 
         ' All void meshes, plus the break mesh of each blast in the active scenario, are passed to
         ' the mesher.
@@ -103,7 +103,7 @@ Partial Public Class slot_blast
                 ml.Add(New AegisMesh(bl.BreakMesh, String.Format(My.Resources.UI_Strings.str_Break_Mesh_from, bl.Id), AegisMesh.MeshType.Unspecified) With {.Type = AegisMesh.MeshType.BreakMesh})
             End If
         Next
-        Dim issm2 As New IsoSurfaceSegmentMesher2(context, orx, ml)
+        Dim issm2 As New IsoSurfaceSegmentMesher2(context, meshingCancellation, ml)
         AddHandler issm2.Progress, AddressOf Me.UpdateProgressBar
         Dim t As Thread = issm2.IsosurfaceThread(bb, r, cellsize, True)
 
@@ -119,15 +119,15 @@ Partial Public Class slot_blast
     Private Sub UpdateProgressBar(contxt As SynchronizationContext, msg As String, p As Integer)
         ' A post is made only when the message or the percent changes, which limits how many
         ' callbacks go onto the UI thread.
-        If Not (msg = ory And p = orz) Then
-            ory = msg
-            orz = p
-            ' The posted lambda reads ory and orz when it runs, so it shows whatever values were
+        If Not (msg = lastProgressMessage And p = lastProgressPercent) Then
+            lastProgressMessage = msg
+            lastProgressPercent = p
+            ' The posted lambda reads lastProgressMessage and lastProgressPercent when it runs, so it shows whatever values were
             ' stored last.
             contxt.Post(Sub()
-                            ProgressBar1.Text = ory
+                            ProgressBar1.Text = lastProgressMessage
                             ' The percent is clamped to 0..100, so a report of 130 shows as 100.
-                            ProgressBar1.Value = Math.Min(100, Math.Max(0, orz))
+                            ProgressBar1.Value = Math.Min(100, Math.Max(0, lastProgressPercent))
                         End Sub, Nothing)
         End If
     End Sub

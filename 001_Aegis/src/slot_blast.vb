@@ -60,7 +60,7 @@ Partial Public Class slot_blast
         ' makes DirectCast throw InvalidCastException.
         selectedScenario = DirectCast(ringTreeNode, SelectableRingsStopesTree.ScenarioNode).Scenario
         ' New blasts go into this scenario (CreateBlast).
-        orv = selectedScenario
+        blastScenario = selectedScenario
 
         ' Items are appended without clearing the combo, in the order ItemIDs returns them.
         ' Running this twice would list each product twice.
