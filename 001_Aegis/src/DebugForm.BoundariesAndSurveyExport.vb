@@ -185,9 +185,9 @@ Partial Public Class DebugForm
                 For Each point In hole.Polyline.Points
                     Dim pointrounded As Point3
                     ' Exact export passes the coordinates straight to the format, with no
-                    ' rounding; random export first sends each point through aqpy.
+                    ' rounding; random export first sends each point through ScatterPoint.
                     If (randomizePoints = True) Then
-                        pointrounded = aqpy(point)
+                        pointrounded = ScatterPoint(point)
                     Else
                         pointrounded = point
                     End If
@@ -281,7 +281,7 @@ Partial Public Class DebugForm
     ''' The point moved by a random amount of up to 0.1 m along each axis: the scatter of a
     ''' surveyed point that the random survey export writes instead of the designed one.
     ''' </summary>
-    Private Function aqpy(point As Point3) As Point3
+    Private Function ScatterPoint(point As Point3) As Point3
         Return New Point3(point.x + (_surveyNoise.NextDouble() - 0.5) * 0.2,
                           point.y + (_surveyNoise.NextDouble() - 0.5) * 0.2,
                           point.z + (_surveyNoise.NextDouble() - 0.5) * 0.2)
@@ -291,7 +291,7 @@ Partial Public Class DebugForm
         Dim pointroudned As Point3
         ' Reuses PointToXml so randomized output has the same layout and rounding as the exact
         ' output.
-        pointroudned = aqpy(pointtoconvert)
+        pointroudned = ScatterPoint(pointtoconvert)
         Return PointToXml(ringId, pointroudned, aRounding)
     End Function
 

@@ -124,15 +124,15 @@ Partial Public Class DebugForm
     Private Function CreateIREDESRing(ByVal ringEntity As RingEntity) As IREDES.Core.Ring
         Dim ring As IREDES.Core.Ring
 
-        Dim eeb As Plane3
-        Dim rt As Point3
+        Dim ringPlane As Plane3
+        Dim referencePoint As Point3
 
         Dim begincoordinate As Vector3
-        Dim aa As Line
+        Dim searchLine As Line
 
         Dim rs As UUBase.Common.Core.DrillRig
-        Dim tp As Point3
-        Dim getprs As PivotingRegion2
+        Dim nearestPivot As Point3
+        Dim pivotRegion As PivotingRegion2
 
         If ringEntity Is Nothing Then
             Return Nothing
@@ -140,40 +140,40 @@ Partial Public Class DebugForm
         If ringEntity.Ring Is Nothing Then
             Return Nothing
         End If
-        eeb = ringEntity.getPlane
+        ringPlane = ringEntity.getPlane
         ' The CType throws if the reference line is not a PiecewiseLinearPath3. A plane that
         ' misses the line yields Nothing for this ring.
-        rt = CType(ringEntity.RingSet.ReferenceLine, PiecewiseLinearPath3).intersectionPoint(eeb)
-        If rt Is Nothing Then
+        referencePoint = CType(ringEntity.RingSet.ReferenceLine, PiecewiseLinearPath3).intersectionPoint(ringPlane)
+        If referencePoint Is Nothing Then
             Return Nothing
         End If
         ' Up crossed with the plane normal gives a horizontal direction in the ring plane. This
         ' assumes the ring plane is not horizontal, because a normal parallel to Vector3.Up gives
         ' a zero vector here.
-        Dim peeppp1 As Vector3 = Vector3.Up.crossProduct(eeb.normal).norm
+        Dim horizontal As Vector3 = Vector3.Up.crossProduct(ringPlane.normal).norm
 
         ' This works out to Up projected into the ring plane and normalised, since n × (Up × n) =
         ' Up − n(n·Up) for a unit normal.
-        begincoordinate = eeb.normal.crossProduct(peeppp1).norm
+        begincoordinate = ringPlane.normal.crossProduct(horizontal).norm
 
         ' The search line runs from the reference-line intersection downward within the ring
         ' plane, and the nearest pivot is looked for along it.
-        aa = New Line(rt, -1 * begincoordinate)
+        searchLine = New Line(referencePoint, -1 * begincoordinate)
         rs = New UUBase.Common.Core.DrillRig()
         rs.PivotPointHeight = ringEntity.RingSet.Drill.PivotPointHeight
         Dim prods As New DrillPlacementModule(rs, ringEntity.RingSet.Scenario.Project.GetAllMeshesOfType(AegisMesh.MeshType.Void))
 
-        getprs = ringEntity.PivotingRegion
-        tp = Nothing
-        If getprs IsNot Nothing Then
-            tp = getprs.FindNearestPivot(aa)
+        pivotRegion = ringEntity.PivotingRegion
+        nearestPivot = Nothing
+        If pivotRegion IsNot Nothing Then
+            nearestPivot = pivotRegion.FindNearestPivot(searchLine)
         End If
 
-        ring = New IREDES.Core.Ring(ringEntity.Id, eeb, rt)
-        If Not tp Is Nothing Then
-            ring.AlternateTransformationOrigin = tp
+        ring = New IREDES.Core.Ring(ringEntity.Id, ringPlane, referencePoint)
+        If Not nearestPivot Is Nothing Then
+            ring.AlternateTransformationOrigin = nearestPivot
         End If
-        ring.ReferenceLineIntersection = rt
+        ring.ReferenceLineIntersection = referencePoint
         ring.UseAlternateTransformationOrigin = True
         ring.TransformationType = CType(ringEntity.RingSet.Drill.IREDESTransformation, IREDES.Core.Ring.Transformation)
 
