@@ -37,16 +37,16 @@ Partial Public Class NewDebugForm
         ' With no rings there is nothing to export and no message is shown.
         If stope Is Nothing OrElse stope.Rings.Count = 0 Then Exit Sub
         'get the void mesh of that ring
-        Dim loo As IEnumerable(Of AegisMesh) = _global.ActiveProject.GetAllMeshesOfType(AegisMesh.MeshType.Void)
+        Dim voidMeshes As IEnumerable(Of AegisMesh) = _global.ActiveProject.GetAllMeshesOfType(AegisMesh.MeshType.Void)
         ' The probe segment runs from the pivot to the collar of the first hole of the first ring,
         ' so that ring must have at least one hole.
-        Dim ln As New LineSegment(rs.RingEntities(0).FindPivot(rs.RingEntities(0).Ring.Holes(0)), rs.RingEntities(0).Ring.Holes(0).Collar)
+        Dim probe As New LineSegment(rs.RingEntities(0).FindPivot(rs.RingEntities(0).Ring.Holes(0)), rs.RingEntities(0).Ring.Holes(0).Collar)
         Dim re As UU_CAD.CADMesh = Nothing
         ' Only the first void mesh crossed by the probe segment is kept. If none is crossed, re
         ' stays Nothing.
-        For Each rh As AegisMesh In loo
-            If Intersections.IntersectionLineSegmentMesh(ln, rh).Count > 0 Then
-                re = rh
+        For Each voidMesh As AegisMesh In voidMeshes
+            If Intersections.IntersectionLineSegmentMesh(probe, voidMesh).Count > 0 Then
+                re = voidMesh
                 Exit For
             End If
         Next
