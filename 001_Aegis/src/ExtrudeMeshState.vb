@@ -22,13 +22,13 @@ Public Class ExtrudeMeshState
 
     Public Overrides Sub beginState()
         saveCamera()
-        avmi().Focus()
-        If Not avmi().WorkingPlaneLocked Then
-            avmi().WorkingPlane = New CoordinatePlane3(New Point3(0, 0, 0), New Vector3(1, 0, 0), New Vector3(0, 1, 0))
-            avmi().alignCameraWithWorkingPlane(False, AddressOf setVertical)
+        ViewportControl().Focus()
+        If Not ViewportControl().WorkingPlaneLocked Then
+            ViewportControl().WorkingPlane = New CoordinatePlane3(New Point3(0, 0, 0), New Vector3(1, 0, 0), New Vector3(0, 1, 0))
+            ViewportControl().alignCameraWithWorkingPlane(False, AddressOf setVertical)
         Else
-            m_workingPlane = avmi().WorkingPlane
-            avmi().alignCameraWithWorkingPlane(False, AddressOf setBoundary)
+            m_workingPlane = ViewportControl().WorkingPlane
+            ViewportControl().alignCameraWithWorkingPlane(False, AddressOf setBoundary)
         End If
 
         ' The instance is reused, so the flag is reset on every run.
@@ -37,12 +37,12 @@ Public Class ExtrudeMeshState
 
 #Region "Choose Vertical Direction"
     Private Sub setVertical()
-        avmi().showHint(String.Format(My.Resources.UI_Strings.str_Choose_Points_to_Define_Vertical1, Environment.NewLine), Nothing, My.Resources.info_24x24, 62)
-        avmi().getPoints(2, AddressOf chooseVerticalPoints)
+        ViewportControl().showHint(String.Format(My.Resources.UI_Strings.str_Choose_Points_to_Define_Vertical1, Environment.NewLine), Nothing, My.Resources.info_24x24, 62)
+        ViewportControl().getPoints(2, AddressOf chooseVerticalPoints)
     End Sub
 
     Private Sub chooseVerticalPoints(ByVal pts As List(Of Point3))
-        avmi().showHint(Nothing)
+        ViewportControl().showHint(Nothing)
         If (pts Is Nothing OrElse (pts.Count <> 2)) Then
             abortState()
         Else
@@ -50,14 +50,14 @@ Public Class ExtrudeMeshState
 
             ' Makes the plane's orientation independent of which point was clicked first. Disp is
             ' negated whenever Up × Disp points along the current plane's v axis.
-            If (Vector3.Up.crossProduct(Disp).dotProduct(avmi().WorkingPlane.vVector) > 0) Then
+            If (Vector3.Up.crossProduct(Disp).dotProduct(ViewportControl().WorkingPlane.vVector) > 0) Then
                 Disp = -1.0 * Disp
             End If
 
             m_workingPlane = New CoordinatePlane3(pts(0), Disp, Vector3.Up)
-            avmi().WorkingPlaneLocked = True
-            avmi().WorkingPlane = m_workingPlane
-            avmi().alignCameraWithWorkingPlane(False, AddressOf setBoundary)
+            ViewportControl().WorkingPlaneLocked = True
+            ViewportControl().WorkingPlane = m_workingPlane
+            ViewportControl().alignCameraWithWorkingPlane(False, AddressOf setBoundary)
         End If
     End Sub
 
@@ -65,8 +65,8 @@ Public Class ExtrudeMeshState
 
 #Region "Establish Mesh Boundary"
     Private Sub setBoundary()
-        avmi().showHint(String.Format(My.Resources.UI_Strings.str_Click_to_Define_Boundary_Right_Click1, Environment.NewLine), Nothing, My.Resources.info_24x24, 62)
-        avmi().getPoints(-1, AddressOf chooseClosedProfilePoints)
+        ViewportControl().showHint(String.Format(My.Resources.UI_Strings.str_Click_to_Define_Boundary_Right_Click1, Environment.NewLine), Nothing, My.Resources.info_24x24, 62)
+        ViewportControl().getPoints(-1, AddressOf chooseClosedProfilePoints)
     End Sub
 
     Private Sub chooseClosedProfilePoints(ByVal pts As List(Of Point3))
@@ -84,7 +84,7 @@ Public Class ExtrudeMeshState
             pts.Add(pts(0))
             m_linearPath = New CADLinearPath(pts, Color.Blue)
             GlobalSettings.ActiveProject.CADPaths.Add(m_linearPath)
-            avmi().Invalidate()
+            ViewportControl().Invalidate()
 
             If m_linearPath.selfIntersects() Then
                 selfIntersectingBoundary()
@@ -96,8 +96,8 @@ Public Class ExtrudeMeshState
                 ' This is a side view whose plane contains Up and the working-plane normal, so the
                 ' depth can be seen and dragged.
                 Dim TargetPlane = New CoordinatePlane3(m_workingPlane.project(Center), Vector3.Up, m_workingPlane.normal)
-                avmi().alignCameraWith(TargetPlane, True, AddressOf chooseMeshDepth)
-                avmi().WorkingPlane = TargetPlane
+                ViewportControl().alignCameraWith(TargetPlane, True, AddressOf chooseMeshDepth)
+                ViewportControl().WorkingPlane = TargetPlane
             End If
         End If
     End Sub
@@ -120,25 +120,25 @@ Public Class ExtrudeMeshState
 
         ' Since m_depth is the negated signed distance, the extrusion vector equals
         ' signedDistanceTo(cursor) × normal. For example, a distance of 5 gives 5 × normal.
-        Dim triMesh = avmi().extrude(m_linearPath, -m_depth * m_workingPlane.normal, Color.Blue)
+        Dim triMesh = ViewportControl().extrude(m_linearPath, -m_depth * m_workingPlane.normal, Color.Blue)
 
         m_mesh = New AegisMesh(triMesh, My.Resources.UI_Strings.str_Extruded_Mesh, AegisMesh.MeshType.Unspecified)
         GlobalSettings.ActiveProject.CADMeshes.Add(m_mesh)
     End Sub
 
     Private Sub selectMeshDepth()
-        avmi().WorkingPlaneLocked = True
-        avmi().showHint(My.Resources.UI_Strings.str_Set_Mesh_Depth, Nothing, My.Resources.info_24x24, 46)
-        AddHandler avmi().MouseMove, AddressOf meshDepthMoveHandler
-        avmi().getPoints(1, AddressOf meshDepthClickHandler)
+        ViewportControl().WorkingPlaneLocked = True
+        ViewportControl().showHint(My.Resources.UI_Strings.str_Set_Mesh_Depth, Nothing, My.Resources.info_24x24, 46)
+        AddHandler ViewportControl().MouseMove, AddressOf meshDepthMoveHandler
+        ViewportControl().getPoints(1, AddressOf meshDepthClickHandler)
     End Sub
 
     'depth dragged into place using cursor
     Private Sub meshDepthMoveHandler(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        Dim pt As Point3 = avmi().CursorPosition
+        Dim pt As Point3 = ViewportControl().CursorPosition
         m_depth = -m_workingPlane.signedDistanceTo(pt)
         ' The sign only encodes the side, so the shown depth is absolute.
-        avmi().CursorAnnotation = String.Format(My.Resources.UI_Strings.str_Depth, formatLength(Math.Abs(m_depth), 2, True))
+        ViewportControl().CursorAnnotation = String.Format(My.Resources.UI_Strings.str_Depth, formatLength(Math.Abs(m_depth), 2, True))
         createMesh()
     End Sub
 
@@ -154,25 +154,25 @@ Public Class ExtrudeMeshState
 #End Region
 
     Private Sub selfIntersectingBoundary()
-        avmi().showHint(String.Format(My.Resources.UI_Strings.str_Boundary_Self_Intersects_Try_Again, Environment.NewLine), Nothing, My.Resources.warning_24x24, 62)
+        ViewportControl().showHint(String.Format(My.Resources.UI_Strings.str_Boundary_Self_Intersects_Try_Again, Environment.NewLine), Nothing, My.Resources.warning_24x24, 62)
         ' The rejected boundary stays drawn until the next mouse release, and then this one-shot
         ' handler removes it.
-        AddHandler avmi().MouseUp, AddressOf abortSelfIntersectingLoop
-        avmi().getPoints(-1, AddressOf chooseClosedProfilePoints)
+        AddHandler ViewportControl().MouseUp, AddressOf abortSelfIntersectingLoop
+        ViewportControl().getPoints(-1, AddressOf chooseClosedProfilePoints)
     End Sub
     Private Sub abortSelfIntersectingLoop(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         GlobalSettings.ActiveProject.CADPaths.Remove(m_linearPath)
         m_linearPath = Nothing
-        RemoveHandler avmi().MouseUp, AddressOf abortSelfIntersectingLoop
+        RemoveHandler ViewportControl().MouseUp, AddressOf abortSelfIntersectingLoop
     End Sub
 
 
     Public Overrides Sub endState()
         ' Handlers may still be attached if the state ends mid-step.
-        RemoveHandler avmi().MouseUp, AddressOf abortSelfIntersectingLoop
+        RemoveHandler ViewportControl().MouseUp, AddressOf abortSelfIntersectingLoop
 
-        RemoveHandler avmi().MouseMove, AddressOf meshDepthMoveHandler
-        avmi().CursorAnnotation = Nothing
+        RemoveHandler ViewportControl().MouseMove, AddressOf meshDepthMoveHandler
+        ViewportControl().CursorAnnotation = Nothing
 
         If (m_linearPath IsNot Nothing) Then GlobalSettings.ActiveProject.CADPaths.Remove(m_linearPath)
         If m_abort AndAlso (m_mesh IsNot Nothing) Then

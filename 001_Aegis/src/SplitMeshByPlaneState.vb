@@ -42,17 +42,17 @@ Public Class SplitMeshByPlaneState
 
         If True Then
             ' Removing before the add below keeps a repeated beginState from subscribing twice.
-            RemoveHandler avmi().SelectionChanged, AddressOf Me.avmi_SelectionChanged
-            avmi.DiableContextmenu()
-            AddHandler avmi.MouseClick, AddressOf Me.CADViewportControl_MouseClick
+            RemoveHandler ViewportControl().SelectionChanged, AddressOf Me.avmi_SelectionChanged
+            ViewportControl.DiableContextmenu()
+            AddHandler ViewportControl.MouseClick, AddressOf Me.CADViewportControl_MouseClick
 
 
             SelectedMesh = Nothing
         End If
 
-        avmi().SelectionMode = True
-        avmi.showHint(String.Format(My.Resources.UI_Strings.str_Select_Wireframe_to_Split_Press_Esc_to, Environment.NewLine), Nothing, My.Resources.info_24x24, 92)
-        AddHandler avmi().SelectionChanged, AddressOf Me.avmi_SelectionChanged
+        ViewportControl().SelectionMode = True
+        ViewportControl.showHint(String.Format(My.Resources.UI_Strings.str_Select_Wireframe_to_Split_Press_Esc_to, Environment.NewLine), Nothing, My.Resources.info_24x24, 92)
+        AddHandler ViewportControl().SelectionChanged, AddressOf Me.avmi_SelectionChanged
 
         ' Meshes stay dimmed while the state runs. endState restores full brightness.
         For Each mesh In GlobalSettings.ActiveProject.CADMeshes
@@ -67,10 +67,10 @@ Public Class SplitMeshByPlaneState
     End Sub
 
     Public Overrides Sub endState()
-        avmi().DrawArrowHead = False
-        avmi().SelectionMode = False
+        ViewportControl().DrawArrowHead = False
+        ViewportControl().SelectionMode = False
 
-        avmi().EnableContextmenu()
+        ViewportControl().EnableContextmenu()
         restoreCamera()
 
 
@@ -79,15 +79,15 @@ Public Class SplitMeshByPlaneState
         Next
 
 
-        RemoveHandler avmi.MouseClick, AddressOf Me.CADViewportControl_MouseClick
+        RemoveHandler ViewportControl.MouseClick, AddressOf Me.CADViewportControl_MouseClick
 
-        RemoveHandler avmi().SelectionChanged, AddressOf Me.avmi_SelectionChanged
+        RemoveHandler ViewportControl().SelectionChanged, AddressOf Me.avmi_SelectionChanged
     End Sub
 
     Private Sub avmi_SelectionChanged(sender As Object, e As CADViewportControl.SelectionChangedEventArgs)
         Dim items As List(Of ICADEntity)
 
-        items = avmi.SelectedCADEntities()
+        items = ViewportControl.SelectedCADEntities()
 
         Dim mesh As AegisMesh
 
@@ -97,7 +97,7 @@ Public Class SplitMeshByPlaneState
             End If
             Exit Sub
         End If
-        avmi.deSelect(items(0))
+        ViewportControl.deSelect(items(0))
 
         ' Select mesh
         If TypeOf items.Item(0) Is AegisMesh AndAlso e.MousePressed <> MouseButtons.Right Then
@@ -120,29 +120,29 @@ Public Class SplitMeshByPlaneState
         ' The view is saved before the camera is aligned, and restored after points are picked or
         ' when the state ends.
         saveCamera()
-        avmi().DrawArrowHead = True
+        ViewportControl().DrawArrowHead = True
 
-        avmi.Focus()
-        avmi().WorkingPlaneLocked = False
+        ViewportControl.Focus()
+        ViewportControl().WorkingPlaneLocked = False
         ' Horizontal XY plane through the origin, used for picking the two points.
-        avmi().WorkingPlane = New UUBase.Common.Math.Geometry.CoordinatePlane3(
+        ViewportControl().WorkingPlane = New UUBase.Common.Math.Geometry.CoordinatePlane3(
             New UUBase.Common.Math.Geometry.Point3(0, 0, 0),
             New UUBase.Common.Math.Geometry.Vector3(1, 0, 0),
             New UUBase.Common.Math.Geometry.Vector3(0, 1, 0)
             )
 
-        avmi().alignCameraWithWorkingPlane(False, AddressOf choosePositiveUAxis)
+        ViewportControl().alignCameraWithWorkingPlane(False, AddressOf choosePositiveUAxis)
     End Sub
 
     Private Sub choosePositiveUAxis()
-        avmi.showHint(String.Format(My.Resources.UI_Strings.str_Choose_points_to_Define_Vertical, Environment.NewLine), Nothing, My.Resources.info_24x24, 62)
+        ViewportControl.showHint(String.Format(My.Resources.UI_Strings.str_Choose_points_to_Define_Vertical, Environment.NewLine), Nothing, My.Resources.info_24x24, 62)
 
-        avmi.getPoints(2, AddressOf splitMesh)
+        ViewportControl.getPoints(2, AddressOf splitMesh)
     End Sub
 
 
     Private Sub splitMesh(points As List(Of UUBase.Common.Math.Geometry.Point3))
-        avmi.showHint(Nothing)
+        ViewportControl.showHint(Nothing)
         ' A cancelled or incomplete pick aborts the whole state.
         If points Is Nothing OrElse points.Count <> 2 Then
             abortState()
@@ -155,7 +155,7 @@ Public Class SplitMeshByPlaneState
         ' Flip the direction so the plane's orientation does not depend on which point was clicked
         ' first. Picking A then B and picking B then A both end with the cross product of Up and
         ' the direction having a non-positive dot product with the working plane's v axis.
-        If ((Vector3.Up.crossProduct(vector).dotProduct(avmi.WorkingPlane.vVector)) > 0) Then
+        If ((Vector3.Up.crossProduct(vector).dotProduct(ViewportControl.WorkingPlane.vVector)) > 0) Then
             vector = -1.0 * vector
         End If
         ' The plane contains Up and the picked direction, so it is always vertical.

@@ -30,22 +30,22 @@ Public Class ExportMeshState
         ' Removing first keeps this shared instance from holding the handler twice when the
         ' state is begun again. It is re-added at the end of this method, after the selection
         ' set has been emptied.
-        RemoveHandler avmi.SelectionChanged, AddressOf avmi_SelectionChanged
+        RemoveHandler ViewportControl.SelectionChanged, AddressOf avmi_SelectionChanged
 
-        avmi.DiableContextmenu()
+        ViewportControl.DiableContextmenu()
 
-        AddHandler avmi.MouseClick, AddressOf Me_MouseClick
+        AddHandler ViewportControl.MouseClick, AddressOf Me_MouseClick
 
         ' The instance is shared across uses, so picks from an earlier run must be cleared
         ' here.
         SelectionSet.Clear()
 
-        avmi.SelectionMode = True
+        ViewportControl.SelectionMode = True
 
-        avmi.showHint(String.Format(My.Resources.UI_Strings.str_Select_Wireframes_to_Export_Right, Environment.NewLine),
+        ViewportControl.showHint(String.Format(My.Resources.UI_Strings.str_Select_Wireframes_to_Export_Right, Environment.NewLine),
                   Nothing, My.Resources.info_24x24, 92)
 
-        AddHandler avmi.SelectionChanged, AddressOf avmi_SelectionChanged
+        AddHandler ViewportControl.SelectionChanged, AddressOf avmi_SelectionChanged
 
         ' Marking is inverted: every mesh starts SELECTED and a chosen mesh turns DISABLED, so
         ' picked meshes stand out by dimming.
@@ -62,7 +62,7 @@ Public Class ExportMeshState
     End Sub
 
     Private Sub avmi_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs)
-        Dim mylist As List(Of UU_CAD.ICADEntity) = avmi.SelectedCADEntities()
+        Dim mylist As List(Of UU_CAD.ICADEntity) = ViewportControl.SelectedCADEntities()
 
         ' A single picked entity toggles its membership in SelectionSet. Non-mesh entities are
         ' only deselected.
@@ -82,7 +82,7 @@ Public Class ExportMeshState
 
             ' The viewport selection is cleared after every pick, so SelectionSet alone
             ' records which meshes are chosen.
-            avmi.deSelect(mylist(0))
+            ViewportControl.deSelect(mylist(0))
 
         ElseIf mylist.Count > 1 Then
             Throw New Exception("not implemented")
@@ -112,7 +112,7 @@ Public Class ExportMeshState
                 Return
             End If
 
-            Dim ch = New ExportMeshes(GlobalSettings, avmi, mylist)
+            Dim ch = New ExportMeshes(GlobalSettings, ViewportControl, mylist)
             ShowChildForm(ch)
 
         Finally
@@ -121,13 +121,13 @@ Public Class ExportMeshState
                 mesh.brightness = UU_CAD.Intensity.Normal
             Next
 
-            avmi.SelectionMode = False
+            ViewportControl.SelectionMode = False
 
-            avmi.EnableContextmenu()
+            ViewportControl.EnableContextmenu()
 
-            RemoveHandler avmi.SelectionChanged, AddressOf avmi_SelectionChanged
+            RemoveHandler ViewportControl.SelectionChanged, AddressOf avmi_SelectionChanged
 
-            RemoveHandler avmi.MouseClick, AddressOf Me_MouseClick
+            RemoveHandler ViewportControl.MouseClick, AddressOf Me_MouseClick
         End Try
     End Sub
 
@@ -156,26 +156,26 @@ Public Class NewPolylineFromElevationState
 
         ' setView continues in beginState_2 through the callback, so the steps run in the
         ' order beginState, beginState_2, beginState_3, defineLine.
-        avmi.setView(UU_CAD.CADViewportControl.ViewTypeEnum.Top, AddressOf beginState_2)
+        ViewportControl.setView(UU_CAD.CADViewportControl.ViewTypeEnum.Top, AddressOf beginState_2)
     End Sub
 
     Public Overrides Sub endState()
-        avmi.DrawArrowHead = False
+        ViewportControl.DrawArrowHead = False
 
         Call restoreCamera()
     End Sub
 
     Private Sub beginState_2()
-        avmi.showHint(My.Resources.UI_Strings.str_Choose_Line_Elevation, Nothing, My.Resources.info_24x24, 48)
+        ViewportControl.showHint(My.Resources.UI_Strings.str_Choose_Line_Elevation, Nothing, My.Resources.info_24x24, 48)
         ' One picked point gives the height at which the line is drawn.
-        avmi.getPoints(1, AddressOf beginState_3)
+        ViewportControl.getPoints(1, AddressOf beginState_3)
     End Sub
 
     ''' <summary>
     ''' Define working plane normal to the top view.
     ''' </summary>
     Private Sub beginState_3(ByVal points As List(Of UU_.Point3))
-        avmi().showHint(Nothing)
+        ViewportControl().showHint(Nothing)
 
         ' Picking no point aborts the state without creating a line.
         If points Is Nothing OrElse points.Count = 0 Then
@@ -183,22 +183,22 @@ Public Class NewPolylineFromElevationState
             Return
         End If
 
-        avmi().setView(UU_CAD.CADViewportControl.ViewTypeEnum.North, Nothing)
+        ViewportControl().setView(UU_CAD.CADViewportControl.ViewTypeEnum.North, Nothing)
 
         ' Only the origin moves to the picked point; the u and v axes are kept from the
         ' current working plane.
-        avmi().WorkingPlane = New UU_.CoordinatePlane3(points(0), avmi().WorkingPlane.uVector, avmi().WorkingPlane.vVector)
-        avmi.alignCameraWithWorkingPlane(False, AddressOf defineLine)
-        avmi.WorkingPlaneLocked = True
+        ViewportControl().WorkingPlane = New UU_.CoordinatePlane3(points(0), ViewportControl().WorkingPlane.uVector, ViewportControl().WorkingPlane.vVector)
+        ViewportControl.alignCameraWithWorkingPlane(False, AddressOf defineLine)
+        ViewportControl.WorkingPlaneLocked = True
     End Sub
 
     Private Sub defineLine()
-        avmi.SectionView = True
-        avmi.DrawArrowHead = True
-        avmi().showHint(String.Format(My.Resources.UI_Strings.str_Left_Click_To_Add_Points_Right_Click, Environment.NewLine), Nothing, My.Resources.info_24x24, 62)
+        ViewportControl.SectionView = True
+        ViewportControl.DrawArrowHead = True
+        ViewportControl().showHint(String.Format(My.Resources.UI_Strings.str_Left_Click_To_Add_Points_Right_Click, Environment.NewLine), Nothing, My.Resources.info_24x24, 62)
         ' A count of -1 is passed here, unlike the fixed counts 1 and 2 elsewhere. Picking
         ' ends on the right click named in the hint.
-        avmi().getPoints(-1, AddressOf UserHasDefinedLine)
+        ViewportControl().getPoints(-1, AddressOf UserHasDefinedLine)
     End Sub
 
     Protected Overridable Sub UserHasDefinedLine(ByVal points As List(Of UU_.Point3))
@@ -213,14 +213,14 @@ Public Class NewPolylineFromElevationState
             Return Nothing
         End If
 
-        avmi.DrawArrowHead = False
+        ViewportControl.DrawArrowHead = False
 
         Dim line As AegisPath
         Dim name As String = default_name
 
         ' Only AegisPath Ids are passed on as taken names; other paths map to Nothing.
-        If avmi().CADPaths.Count > 0 Then
-            name = Common.Names.SuggestName(name, avmi().CADPaths.Select(Function(c)
+        If ViewportControl().CADPaths.Count > 0 Then
+            name = Common.Names.SuggestName(name, ViewportControl().CADPaths.Select(Function(c)
                                                                              If TypeOf (c) Is AegisPath Then
                                                                                  Return CType(c, AegisPath).Id
                                                                              Else
@@ -270,30 +270,30 @@ Public Class NewPolylineFromTopViewState
     Public Overrides Sub beginState()
         Call saveCamera()
 
-        avmi.DrawArrowHead = True
-        avmi.Focus()
+        ViewportControl.DrawArrowHead = True
+        ViewportControl.Focus()
         ' The plane is unlocked first so the reset below takes effect.
-        avmi.WorkingPlaneLocked = False
+        ViewportControl.WorkingPlaneLocked = False
 
         ' Start from the XY plane at the origin, with v = (0, 1, 0). That v is the axis the
         ' flip test in defineVertical_2 compares against.
-        avmi.WorkingPlane = New UU_.CoordinatePlane3(New UU_.Point3(0.0, 0.0, 0.0), New UU_.Vector3(1.0, 0.0, 0.0), New UU_.Vector3(0.0, 1.0, 0.0))
+        ViewportControl.WorkingPlane = New UU_.CoordinatePlane3(New UU_.Point3(0.0, 0.0, 0.0), New UU_.Vector3(1.0, 0.0, 0.0), New UU_.Vector3(0.0, 1.0, 0.0))
 
 
-        avmi.alignCameraWithWorkingPlane(False, AddressOf defineVertical)
+        ViewportControl.alignCameraWithWorkingPlane(False, AddressOf defineVertical)
     End Sub
 
     Public Overrides Sub endState()
-        avmi.DrawArrowHead = False
+        ViewportControl.DrawArrowHead = False
 
         Call restoreCamera()
     End Sub
 
     Private Sub defineVertical()
-        avmi.showHint(String.Format(My.Resources.UI_Strings.str_Choose_points_to_Define_Vertical, Environment.NewLine), Nothing, My.Resources.info_24x24, 62)
+        ViewportControl.showHint(String.Format(My.Resources.UI_Strings.str_Choose_points_to_Define_Vertical, Environment.NewLine), Nothing, My.Resources.info_24x24, 62)
         ' The two points set the origin and the horizontal direction of the vertical drawing
         ' plane.
-        avmi.getPoints(2, AddressOf defineVertical_2)
+        ViewportControl.getPoints(2, AddressOf defineVertical_2)
     End Sub
 
     ''' <summary>
@@ -301,7 +301,7 @@ Public Class NewPolylineFromTopViewState
     ''' </summary>
     ''' <param name="points">New vertical and origin.</param>
     Private Sub defineVertical_2(points As List(Of UU_.Point3))
-        avmi().showHint(Nothing)
+        ViewportControl().showHint(Nothing)
 
         If points Is Nothing OrElse points.Count <> 2 Then
             Call MyBase.abortState()
@@ -312,7 +312,7 @@ Public Class NewPolylineFromTopViewState
         ' Flip the direction so that Up × vertical never points along the current working
         ' plane's v axis. The plane then faces the same way whichever of the two points was
         ' picked first.
-        If (UU_.Vector3.Up.crossProduct(vertical)).dotProduct(avmi.WorkingPlane.vVector) > 0.0 Then
+        If (UU_.Vector3.Up.crossProduct(vertical)).dotProduct(ViewportControl.WorkingPlane.vVector) > 0.0 Then
             vertical = -1.0 * vertical
         End If
 
@@ -320,16 +320,16 @@ Public Class NewPolylineFromTopViewState
         ' The axes are Up and the picked direction, so the plane stands vertical through the
         ' first point.
         Dim plane = New UU_.CoordinatePlane3(points(0), UU_.Vector3.Up, vertical)
-        avmi.WorkingPlaneLocked = True ' make sure to lock plane; otherwise changes dont "stick"
-        avmi.WorkingPlane = plane
+        ViewportControl.WorkingPlaneLocked = True ' make sure to lock plane; otherwise changes dont "stick"
+        ViewportControl.WorkingPlane = plane
 
-        avmi.alignCameraWithWorkingPlane(False, AddressOf defineLine)
+        ViewportControl.alignCameraWithWorkingPlane(False, AddressOf defineLine)
     End Sub
 
     Private Sub defineLine()
-        avmi.SectionView = True
-        avmi().showHint(String.Format(My.Resources.UI_Strings.str_Click_to_Add_Polyline_Right_Click_When, Environment.NewLine), Nothing, My.Resources.info_24x24, 62)
-        avmi().getPoints(-1, AddressOf UserHasDefinedLine)
+        ViewportControl.SectionView = True
+        ViewportControl().showHint(String.Format(My.Resources.UI_Strings.str_Click_to_Add_Polyline_Right_Click_When, Environment.NewLine), Nothing, My.Resources.info_24x24, 62)
+        ViewportControl().getPoints(-1, AddressOf UserHasDefinedLine)
     End Sub
 
     Protected Overridable Sub UserHasDefinedLine(ByVal points As List(Of UU_.Point3))
@@ -346,13 +346,13 @@ Public Class NewPolylineFromTopViewState
             Return Nothing
         End If
 
-        avmi.DrawArrowHead = False
+        ViewportControl.DrawArrowHead = False
 
         Dim line As AegisPath
         Dim name As String = default_name
 
-        If avmi.CADPaths.Count > 0 Then
-            name = Common.Names.SuggestName(name, avmi.CADPaths.Select(Function(c)
+        If ViewportControl.CADPaths.Count > 0 Then
+            name = Common.Names.SuggestName(name, ViewportControl.CADPaths.Select(Function(c)
                                                                            If TypeOf (c) Is AegisPath Then
                                                                                Return CType(c, AegisPath).Id
                                                                            Else

@@ -45,38 +45,38 @@ Public MustInherit Class UIState
     End Property
 
     ''' <summary>The 3-D viewport the state works in.</summary>
-    Protected Function avmi() As UU_CAD.CADViewportControl
+    Protected Function ViewportControl() As UU_CAD.CADViewportControl
         Return m_manager?.ViewportControl
     End Function
 
     Protected ReadOnly Property activeViewport As UU_CAD.CADViewportControl
         Get
-            Return avmi()
+            Return ViewportControl()
         End Get
     End Property
 
     Protected ReadOnly Property activeCADViewport As UU_CAD.CADViewportControl
         Get
-            Return avmi()
+            Return ViewportControl()
         End Get
     End Property
 
     Protected ReadOnly Property Viewport As UU_CAD.CADViewportControl
         Get
-            Return avmi()
+            Return ViewportControl()
         End Get
     End Property
 
     Protected Function getCADControl() As UU_CAD.CADViewportControl
-        Return avmi()
+        Return ViewportControl()
     End Function
 
     Protected Function getViewport() As UU_CAD.CADViewportControl
-        Return avmi()
+        Return ViewportControl()
     End Function
 
     Protected Function getActiveViewport() As UU_CAD.CADViewportControl
-        Return avmi()
+        Return ViewportControl()
     End Function
 
     ''' <summary>Shows a form as a child of the main window.</summary>
@@ -116,14 +116,14 @@ Public MustInherit Class UIState
 
 #Region "Camera"
     Protected Sub saveCamera()
-        If avmi() IsNot Nothing Then
-            m_camera = avmi().Camera
+        If ViewportControl() IsNot Nothing Then
+            m_camera = ViewportControl().Camera
         End If
     End Sub
 
     Friend Sub restoreCamera()
-        If m_camera IsNot Nothing AndAlso avmi() IsNot Nothing Then
-            avmi().Camera = m_camera
+        If m_camera IsNot Nothing AndAlso ViewportControl() IsNot Nothing Then
+            ViewportControl().Camera = m_camera
         End If
     End Sub
 #End Region
