@@ -86,16 +86,14 @@ namespace calmeZo.IO.Helpers
         public static SaveFileDialog SaveFileDialogObject(string title, string filter, string suggestedFileName, string initialDirectory, int defaultExtension)
         {
             var dialog = SaveFileDialogObject(title, filter, suggestedFileName, initialDirectory);
+            //Default extension index not recommended for -1 or 0.  shoudl not be set even if specified.
+            //If value is 0, then use default value assigned as per expert recommendations
+            //https://msdn.microsoft.com/en-us/library/system.windows.forms.commondialog.filterindex%28v=vs.110%29.aspx
+            if (defaultExtension >= 1)
             {
-                //Default extension index not recommended for -1 or 0.  shoudl not be set even if specified.
-                //If value is 0, then use default value assigned as per expert recommendations
-                //https://msdn.microsoft.com/en-us/library/system.windows.forms.commondialog.filterindex%28v=vs.110%29.aspx
-                if (defaultExtension >= 1)
-                {
-                    dialog.FilterIndex = defaultExtension;
-                }
-                return dialog;
+                dialog.FilterIndex = defaultExtension;
             }
+            return dialog;
         }
 
         /// <summary>
@@ -105,21 +103,19 @@ namespace calmeZo.IO.Helpers
         public static SaveFileDialog SaveFileDialogObject(string title, string filter, string suggestedFileName, string initialDirectory)
         {
             var dialog = GetBaseSaveFileDialogPrompt(title, filter);
+            if (!string.IsNullOrEmpty(suggestedFileName))
             {
-                if (!string.IsNullOrEmpty(suggestedFileName))
-                {
-                    dialog.FileName = suggestedFileName;
-                }
-
-                // Directory.Exists returns false for null or empty paths, so no separate check is
-                // needed.
-                if (Directory.Exists(initialDirectory))
-                {
-                    dialog.InitialDirectory = initialDirectory;
-                }
-
-                return dialog;
+                dialog.FileName = suggestedFileName;
             }
+
+            // Directory.Exists returns false for null or empty paths, so no separate check is
+            // needed.
+            if (Directory.Exists(initialDirectory))
+            {
+                dialog.InitialDirectory = initialDirectory;
+            }
+
+            return dialog;
         }
 
         /// <summary>
