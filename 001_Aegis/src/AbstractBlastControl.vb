@@ -137,30 +137,32 @@ Public MustInherit Class AbstractBlastControl
         Dim newMeshes As New List(Of UUBase.Common.Math.Geometry.Mesh)
         Dim newMeshStyles As New Dictionary(Of UUBase.Common.Math.Geometry.Mesh, UUBase.Common.ObjectStyles.PolygonStyle)
 
-        For Each cmesh As UU_CAD.CADMesh In Me._CADMeshes
-            ' Only AegisMesh items are drawn; other CAD meshes are left out.
-            If TypeOf cmesh Is AegisMesh Then
+        If Me._CADMeshes IsNot Nothing Then
+            For Each cmesh As UU_CAD.CADMesh In Me._CADMeshes
+                ' Only AegisMesh items are drawn; other CAD meshes are left out.
+                If TypeOf cmesh Is AegisMesh Then
 
-                ' Visible meshes are opaque and hidden ones half transparent; a source colour with
-                ' alpha below 255 gives a dashed outline. A hidden red mesh with alpha 200 gives
-                ' ARGB(128,255,0,0), dashed.
-                Dim transparency As Integer = If(cmesh.Visible, 255, 128)
-                Dim meshcolor As Color = Color.FromArgb(
-                            transparency, cmesh.Color.R, cmesh.Color.G, cmesh.Color.B)
-                Dim dt As Drawing2D.DashStyle = If(cmesh.Color.A < 255, Drawing2D.DashStyle.Dash, Drawing2D.DashStyle.Solid)
+                    ' Visible meshes are opaque and hidden ones half transparent; a source colour with
+                    ' alpha below 255 gives a dashed outline. A hidden red mesh with alpha 200 gives
+                    ' ARGB(128,255,0,0), dashed.
+                    Dim transparency As Integer = If(cmesh.Visible, 255, 128)
+                    Dim meshcolor As Color = Color.FromArgb(
+                                transparency, cmesh.Color.R, cmesh.Color.G, cmesh.Color.B)
+                    Dim dt As Drawing2D.DashStyle = If(cmesh.Color.A < 255, Drawing2D.DashStyle.Dash, Drawing2D.DashStyle.Solid)
 
-                Dim style As New UUBase.Common.ObjectStyles.PolygonStyle With {
-                   .OutlineColor = meshcolor,
-                   .OutlineStyle = dt,
-                   .OutlineThickness = 1.0F
-                   }
+                    Dim style As New UUBase.Common.ObjectStyles.PolygonStyle With {
+                       .OutlineColor = meshcolor,
+                       .OutlineStyle = dt,
+                       .OutlineThickness = 1.0F
+                       }
 
-                newMeshes.Add(cmesh)
-                ' Dictionary.Add throws if the same mesh appears twice in the collection.
-                newMeshStyles.Add(cmesh, style)
-            End If
+                    newMeshes.Add(cmesh)
+                    ' Dictionary.Add throws if the same mesh appears twice in the collection.
+                    newMeshStyles.Add(cmesh, style)
+                End If
 
-        Next
+            Next
+        End If
         Me._meshes = newMeshes
         ' Every ring renderer is given the same list and style dictionary.
         For Each ring2d As RingRenderer2D In _2dRings
@@ -331,6 +333,7 @@ Public MustInherit Class AbstractBlastControl
         ' becomes the tooltip target.
         If Not _hoverRing Is Nothing AndAlso obj Is Nothing Then
             _hoverRing.HotCharge = Nothing
+            _hoverRing.HotDeck = Nothing
             Me.Invalidate(New Rectangle(Point.Round(_hoverRing.Bounds.Location), Size.Round(_hoverRing.Bounds.Size)))
             _hoverRing = Nothing
         ElseIf obj Is Nothing Then
@@ -349,6 +352,7 @@ Public MustInherit Class AbstractBlastControl
                 _hoverTimer.Stop()
                 If _toolTip IsNot Nothing Then
                     _toolTip.Hide(Me)
+                    _toolTip.Dispose()
                     _toolTip = Nothing
                 End If
             End If
@@ -372,12 +376,13 @@ Public MustInherit Class AbstractBlastControl
     End Sub
     Protected Overrides Sub OnBeforeCellEdit(ByVal e As CellEditEventArgs)
 
-        MyBase.OnAfterCellEditComplete(e)
+        MyBase.OnBeforeCellEdit(e)
 
 
         ' Any open tooltip is hidden when editing begins so it does not cover the editor.
         If _toolTip IsNot Nothing Then
             _toolTip.Hide(Me)
+            _toolTip.Dispose()
             _toolTip = Nothing
         End If
     End Sub
@@ -429,7 +434,7 @@ Public MustInherit Class AbstractBlastControl
         'OnSelectedNodeChanged stops working after the scroll bars have been used.
         Dim curNode As BlastBaseNode = TryCast(SelectedNode, BlastBaseNode)
 
-        If curNode IsNot Nothing Then
+        If curNode IsNot Nothing AndAlso curNode.Parent IsNot Nothing Then
             Dim invalidRect As Rectangle = e.InvalidRect
 
             ' Repaints the first row under the selected node's parent whenever the invalidated
