@@ -12,7 +12,7 @@ Public MustInherit Class AbstractCADEntity
     Public Property Metric As Boolean
 
     Protected Function lengthString(ByVal value As Double) As String
-        If Metric Then
+        If Not Metric Then
             Return value.ToString(String.Format("F{0}", UUBase.Common.Math.Units.Length.getName(UUBase.Common.Math.Units.Length.Unit.Inches)))
         Else
             Dim convertedValue As Double = UUBase.Common.Math.Units.Length.Convert(value, UUBase.Common.Math.Units.Length.Unit.Inches, UUBase.Common.Math.Units.Length.Unit.Centimeters)
