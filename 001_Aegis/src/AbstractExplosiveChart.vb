@@ -55,9 +55,13 @@ Partial Public MustInherit Class AbstractExplosiveChart
         Set(value As Boolean)
             If _showDesignValue <> value Then
                 _showDesignValue = value
-                ' Only toggles visibility, so _designSeries must already exist; nothing is
-                ' recalculated here.
+                ' Toggles visibility, so _designSeries must already exist; when shown, the plots
+                ' are recalculated to pick up any diameter change made while hidden.
                 _designSeries.Visible = _showDesignValue
+                If _showDesignValue Then
+                    UpdatePlots()
+                    UpdateDesignPlot()
+                End If
             End If
         End Set
     End Property
