@@ -71,7 +71,7 @@ Public Class AbstractTreeBasedOptionsForm
     ''' </summary>
     Public Sub OnSelectedNodeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AdvTree1.SelectedIndexChanged
         HelpButton = False
-        Dim s = TryCast(AdvTree1.SelectedNode.Tag, SuperTabItem)
+        Dim s = If(AdvTree1.SelectedNode Is Nothing, Nothing, TryCast(AdvTree1.SelectedNode.Tag, SuperTabItem))
         If s IsNot Nothing Then
             SuperTabControl1.SelectedTab = s
             If SuperTabControl1.SelectedPanel IsNot Nothing AndAlso SuperTabControl1.SelectedPanel.Tag IsNot Nothing Then
