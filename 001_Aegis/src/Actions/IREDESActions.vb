@@ -117,11 +117,13 @@ Namespace Global.Actions
             End If
 
             Dim list As New List(Of IREDES.Core.Stope)
+            Dim selectedConvention As IREDES.Core.Ring.Transformation = Nothing
             For Each item In scen.RingSets
                 Dim stope = New IREDES.Core.Stope(item.ID)
                 ' Ring sets with no drill are skipped without a message. The stope built above is
                 ' discarded.
                 If item.Drill Is Nothing Then Continue For
+                If list.Count = 0 Then selectedConvention = CType(item.Drill.IREDESTransformation, IREDES.Core.Ring.Transformation)
                 stope.Drill = New IREDES.Core.Drill(item.Drill.Manufacturer, item.Drill.ID, CType(item.Drill.IREDESTransformation, IREDES.Core.Ring.Transformation))
                 For Each ringFromRingSet In item.RingEntities
                     ' An empty ring Id in any ring set stops the whole scenario export.
@@ -148,7 +150,7 @@ Namespace Global.Actions
                 ' This is the drill of the first ring set that has one, which need not be
                 ' scen.RingSets(0).
                 form.SelectedDrill = list(0).Drill
-                form.RingCoordinateConvention = CType(scen.RingSets(0).Drill.IREDESTransformation, IREDES.Core.Ring.Transformation)
+                form.RingCoordinateConvention = selectedConvention
                 form.StartPosition = FormStartPosition.CenterParent
                 ' As in the stope export, saved options are applied after the defaults above and
                 ' override them.
@@ -161,8 +163,9 @@ Namespace Global.Actions
 
         <System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)>
         Public Sub ExportRingSetToIREDESQualityReportFile(stope As RingSet, parentForm As System.Windows.Forms.Form, settings As GlobalSettings)
-            ' This returns silently when any argument is missing.
+            ' This returns silently when any argument or the drill is missing.
             If stope Is Nothing OrElse parentForm Is Nothing OrElse settings Is Nothing Then Exit Sub
+            If stope.Drill Is Nothing Then Exit Sub
 
             ' Unlike the plan export, the stope gets no drill here. The drill is set on the form
             ' instead.
