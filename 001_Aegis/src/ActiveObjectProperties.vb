@@ -34,8 +34,7 @@ Partial Public Class ActiveObjectProperties
             Case ObjectLevel.Hole
                 Me.AdvPropertyGrid1.SelectedObject = mActiveProject.ActiveHole(True)
             Case ObjectLevel.Ring
-                ' Reads through ActiveRingEntity without a check, so a ring entity must be active.
-                Me.AdvPropertyGrid1.SelectedObject = mActiveProject.ActiveRingEntity.Ring
+                Me.AdvPropertyGrid1.SelectedObject = If(mActiveProject.ActiveRingEntity Is Nothing, Nothing, mActiveProject.ActiveRingEntity.Ring)
             Case ObjectLevel.RingEntity
                 Me.AdvPropertyGrid1.SelectedObject = mActiveProject.ActiveRingEntity
             Case ObjectLevel.Ringset
@@ -43,7 +42,7 @@ Partial Public Class ActiveObjectProperties
             Case ObjectLevel.Scenario
                 Me.AdvPropertyGrid1.SelectedObject = mActiveProject.ActiveScenario
             Case ObjectLevel.RingLoadingParameters
-                Me.AdvPropertyGrid1.SelectedObject = mActiveProject.ActiveRingEntity.LoadingParameters
+                Me.AdvPropertyGrid1.SelectedObject = If(mActiveProject.ActiveRingEntity Is Nothing, Nothing, mActiveProject.ActiveRingEntity.LoadingParameters)
             Case ObjectLevel.RingsetLoadingParameters
                 ' Shows an empty grid when no ringset is active.
                 Me.AdvPropertyGrid1.SelectedObject = If(mActiveProject.ActiveStope Is Nothing, Nothing, mActiveProject.ActiveStope.LoadingParameters)
@@ -65,7 +64,7 @@ Partial Public Class ActiveObjectProperties
             Me.AdvPropertyGrid1.SelectedObject = mActiveProject.ActiveRingEntity
         End If
         If EnumerationComboBox1.SelectedIndex = 1 Then
-            Me.AdvPropertyGrid1.SelectedObject = mActiveProject.ActiveRingEntity.Ring
+            Me.AdvPropertyGrid1.SelectedObject = If(mActiveProject.ActiveRingEntity Is Nothing, Nothing, mActiveProject.ActiveRingEntity.Ring)
         End If
         If EnumerationComboBox1.SelectedIndex = 5 Then
             Me.AdvPropertyGrid1.SelectedObject = If(mActiveProject.ActiveRingEntity Is Nothing, Nothing, mActiveProject.ActiveRingEntity.LoadingParameters)
