@@ -39,6 +39,7 @@ Public Class AddNewBlastToScenarioCommand
             myBlast.SequencingParameters = myScenario.Project?.SequencingParameters?.Clone()
             myBlast.TimingParameters = myScenario.Project?.TimingParameters?.Clone()
         End If
+        myPreviouslyActivatedBlast = myScenario.ActiveBlast
         myScenario.Blasts.Add(myBlast)
         If myScenario.ActiveBlast Is Nothing Then
             myScenario.ActiveBlast = myBlast
