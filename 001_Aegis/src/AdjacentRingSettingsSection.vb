@@ -11,7 +11,7 @@ Partial Public Class AdjacentRingSettingsSection
     ' Bindings are cleared first because adding a second binding to the same control property
     ' throws. OnPropertyChanged writes each change to the settings at once.
     chkShowAdjacentRings.DataBindings.Clear()
-    chkShowAdjacentRings.DataBindings.Add(New Binding(".", _settings, "showRingAdjacents", True, DataSourceUpdateMode.OnPropertyChanged))
+    chkShowAdjacentRings.DataBindings.Add(New Binding("Checked", _settings, "showRingAdjacents", True, DataSourceUpdateMode.OnPropertyChanged))
     lspHoleStyle.DataBindings.Clear()
     lspHoleStyle.DataBindings.Add(New Binding("SelectedLineStyle", _settings, "HolesLineStyle", True, DataSourceUpdateMode.OnPropertyChanged))
     ' The style picker is enabled only while adjacent rings are shown.
