@@ -52,6 +52,7 @@ Public Class AdjacentRingsDisplayOptions
                 m_selectedRing = value
                 ' Uses the ring Id in the title when a ring is set, otherwise the plain title.
                 Me.Text = If(m_selectedRing Is Nothing, My.Resources.UI_Strings.str_Adjacent_Ring_Display_Options, String.Format(My.Resources.UI_Strings.str_Adjacent_Ring_Display_Options1, m_selectedRing.Id))
+                OnPropertyChanged(SELECTED_RING_PROPERTY_IDENTIFIER)
             End If
         End Set
     End Property
