@@ -396,6 +396,8 @@ Public Class AdvancedIsosurfaceForm
             bm.Type = AegisMesh.MeshType.BreakMesh
 
             syncContext.Post(Sub()
+                                 ' A run cancelled by a restart or by closing the form posts nothing.
+                                 If ctoken.IsCancellationRequested Then Return
                                  ' Cleared so the next ValidateForm does not cancel or join a run
                                  ' that has already finished.
                                  generateTokenSource = Nothing
