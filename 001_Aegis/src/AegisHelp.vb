@@ -78,6 +78,7 @@ Public NotInheritable Class AegisHelp
             If Not (Process.HasExited) Then
                 Process.Kill()
             End If
+            Process.Dispose()
         End If
 
     End Sub
@@ -91,7 +92,7 @@ Public NotInheritable Class AegisHelp
         Info.Verb = "open"
         ' -mapid opens the topic with that numeric map ID, and the same number names the page
         ' folder. For example, 42 in aegis.chm gives ms-its:<dir>\aegis.chm::/ms_42/index.htm.
-        Info.Arguments = String.Format("hh.exe -mapid {0} ms-its:{1}::/ms_{0}/index.htm", TopicId, GetHelpFileLocation(FileName))
+        Info.Arguments = String.Format("-mapid {0} ms-its:{1}::/ms_{0}/index.htm", TopicId, GetHelpFileLocation(FileName))
         ' Verb only takes effect when the shell starts the process.
         Info.UseShellExecute = True
         Process.StartInfo = Info
@@ -109,7 +110,7 @@ Public NotInheritable Class AegisHelp
         Info.Verb = "open"
 
         ' With no topic, the viewer opens the file at its default page.
-        Info.Arguments = String.Format("hh.exe ms-its:{0}", GetHelpFileLocation(FileName))
+        Info.Arguments = String.Format("ms-its:{0}", GetHelpFileLocation(FileName))
 
         Info.UseShellExecute = True
         Process.StartInfo = Info
