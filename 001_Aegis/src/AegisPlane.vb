@@ -259,6 +259,8 @@ Partial Public Class AegisPlane
     Public Overloads Function Equals(ByVal other As AegisPlane) As Boolean Implements IEquatable(Of AegisPlane).Equals
         If Me Is other Then Return True
 
+        If other Is Nothing Then Return False
+
         If Not Plane.Equals(other.Plane) Then Return False
 
         If Visible <> other.Visible Then Return False
