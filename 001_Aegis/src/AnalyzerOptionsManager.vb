@@ -90,7 +90,7 @@ Public Class AnalyzerOptionsManager : Implements INotifyPropertyChanged
             AddHandler _SelectedBlast.PropertyChanged, AddressOf OnBlastPropertyChanged
         End If
         ' The enabled flags set here depend on _Settings.ReadOnlyMode whenever the blast has a
-        ' field. Settings are expected to be supplied before such a blast is selected.
+        ' field; without settings, deleting the field stays disabled.
         UpdateBlastLicense(_SelectedLicense, blast)
     End Sub
 
@@ -322,7 +322,7 @@ Public Class AnalyzerOptionsManager : Implements INotifyPropertyChanged
         ' blast to already have a field.
         Dim BlastWithField As Boolean = blast IsNot Nothing AndAlso blast.Field IsNot Nothing
         ' Deleting a field ignores the license and is blocked only by read-only mode.
-        isDeleteFieldEnabled = BlastWithField AndAlso Not _Settings.ReadOnlyMode
+        isDeleteFieldEnabled = BlastWithField AndAlso _Settings IsNot Nothing AndAlso Not _Settings.ReadOnlyMode
         ' These flags read _SelectedLicense instead of the license parameter. Every caller passes
         ' that same field, so the result is identical.
         isMeshFieldEnabled = BlastWithField AndAlso _SelectedLicense IsNot Nothing AndAlso _SelectedLicense.AllowFields
@@ -731,7 +731,7 @@ Public Class AnalyzerOptionsManager : Implements INotifyPropertyChanged
         End Set
     End Property
 
-    Public Const PI_GENERATE_FIELD_BUTTON_TOOLTIP_TITLE As String = "GenerateButtonTooltipTitle"
+    Public Const PI_GENERATE_FIELD_BUTTON_TOOLTIP_TITLE As String = "GenerateFieldButtonTooltipTitle"
     Private _GenerateFieldButtonTooltipTitle As String
     Public Property GenerateFieldButtonTooltipTitle As String
         Get
@@ -942,7 +942,7 @@ Public Class AnalyzerOptionsManager : Implements INotifyPropertyChanged
         End Set
     End Property
 
-    Public Const PI_VIEW_FIELD_BUTTON_TOOLTIP_TITLE As String = "ViewButtonTooltipTitle"
+    Public Const PI_VIEW_FIELD_BUTTON_TOOLTIP_TITLE As String = "ViewFieldButtonTooltipTitle"
     Private _ViewFieldButtonTooltipTitle As String
     Public Property ViewFieldButtonTooltipTitle As String
         Get
