@@ -389,7 +389,9 @@ _outerCircleLineStyle.Thickness)
         Using p
             ' Filled 3x3 arrowheads sit at the outer end of each line, so the arrows point
             ' outward.
-            p.CustomEndCap = New System.Drawing.Drawing2D.AdjustableArrowCap(3, 3, True)
+            Using cap As New System.Drawing.Drawing2D.AdjustableArrowCap(3, 3, True)
+                p.CustomEndCap = cap
+            End Using
 
             For Each point In points
                 g.DrawSafeLine(p, center, point)
@@ -512,9 +514,9 @@ _outerCircleLineStyle.Thickness)
 
         Dim textIndex As Integer = 0
         For Each point In points
-            Using gp As New Drawing2D.GraphicsPath
+            Using gp As New Drawing2D.GraphicsPath, sf As New StringFormat()
                 gp.AddString(texts(textIndex), Font.FontFamily, Font.Style, Font.Size, _
-                             point, New StringFormat())
+                             point, sf)
 
                 textIndex = textIndex + 1
 
@@ -558,6 +560,8 @@ _outerCircleLineStyle.Thickness)
                 ' therefore stop short of the text instead of overprinting it. Draw resets the
                 ' clip at the end.
                 g.ExcludeClip(textRegion)
+                textRegion.Dispose()
+                translation.Dispose()
             End Using
         Next
     End Sub
