@@ -33,7 +33,7 @@ Public Class AnnotatedPointOptionsEditorPanel
         ' OnPropertyChanged writes each edit straight into OverriddenPointStyle.
         panel_pe.cp_bg.DataBindings.Add(New Binding("SelectedColor", options.OverriddenPointStyle, "BackColor", True, DataSourceUpdateMode.OnPropertyChanged))
         panel_pe.ts_label.DataBindings.Add(New Binding("VisibleOnObject", options.OverriddenPointStyle, "VisibleOnObject", True, DataSourceUpdateMode.OnPropertyChanged))
-        panel_pe.SpinEdit1.DataBindings.Add(New Binding("Size", options.OverriddenPointStyle, "Scale", True, DataSourceUpdateMode.OnPropertyChanged))
+        panel_pe.SpinEdit1.DataBindings.Add(New Binding("Value", options.OverriddenPointStyle, "Scale", True, DataSourceUpdateMode.OnPropertyChanged))
 
         AddHandler cb_display.SelectedValueChanged, AddressOf Display_Changed
         AddHandler panel_pe.ImageComboBoxEdit1.SelectedValueChanged, AddressOf Icon_Changed
