@@ -76,9 +76,10 @@ Partial Public Class AssignMeshToBlastForm2
         Me.ProgressBar1.Value = 0
         If (Me._cancellation IsNot Nothing) Then
             Me.ProgressBar1.Text = My.Resources.UI_Strings.str_Restarting
+            ' Cancelled first, so a finished run's callback that DoEvents runs posts nothing.
+            Me._cancellation.Cancel()
             ' DoEvents lets the Restarting text paint before the Join below blocks the UI thread.
             Application.DoEvents()
-            Me._cancellation.Cancel()
 
 #If Not ASYNC Then
             ' The old worker writes the same fields, so it must finish before a new one starts.
@@ -134,7 +135,7 @@ Partial Public Class AssignMeshToBlastForm2
                 ' This grid reuses the pre-blast origin and X, Y and Z resolution, so both grids
                 ' can be compared cell by cell below. It holds only the break mesh.
                 rockDefinitionBlast = New UUBase.FragmentationCalculation.VoxelRockDefinition(voxelSize, New UUBase.Common.Math.Geometry.Point3(rockDefinitionPreBlast.X0, rockDefinitionPreBlast.Y0, rockDefinitionPreBlast.Z0), rockDefinitionPreBlast.XRes, rockDefinitionPreBlast.YRes, rockDefinitionPreBlast.ZRes, {breakMesh}, {})
-                Me.UpdateProgress(CType(context, Threading.SynchronizationContext), My.Resources.UI_Strings.str_Computing_post_blast_volumes, 2)
+                Me.UpdateProgress(CType(context, Threading.SynchronizationContext), My.Resources.UI_Strings.str_Computing_post_blast_volumes, 50)
                 ' Post-blast progress runs from 50 to 80 percent.
                 AddHandler rockDefinitionBlast.SliceComputed, Sub(slice) Me.UpdateProgress(context, My.Resources.UI_Strings.str_Computing_post_blast_volumes1, CInt(50 + 30 * (slice + 1) / rockDefinitionBlast.YRes))
 
@@ -224,6 +225,8 @@ Partial Public Class AssignMeshToBlastForm2
             Me._blast.PotentialVolumeErrors = potentialErrors
 
             context.Post(Sub()
+                             ' A run cancelled by a restart or by closing the form posts nothing.
+                             If token.IsCancellationRequested Then Return
                              Me._cancellation = Nothing
                              Dim warningText As String = Nothing
                              If potentialErrors Then
