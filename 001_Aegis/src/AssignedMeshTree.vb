@@ -41,8 +41,8 @@ Public Class AssignedMeshTree
         Return bmp
     End Function
 
-    Private _AssignedMeshes As List(Of MeshNode)
-    Private _AssignedRings As List(Of RingNode)
+    Private _AssignedMeshes As New List(Of MeshNode)
+    Private _AssignedRings As New List(Of RingNode)
 
     Private _Controller As BMEVolumeAssignmentController
 
