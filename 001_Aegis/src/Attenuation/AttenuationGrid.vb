@@ -118,7 +118,7 @@ Partial Public Class AttenuationGrid
             .EnableHeaderMarkup = True
             .EnableFiltering = Style.Tbool.False
             .FilterEditType = FilterEditType.None
-            .EditorType = GetType(DataGridViewCheckBoxCell)
+            .EditorType = GetType(GridCheckBoxXEditControl)
         End With
 
         _exclude_column = exclude_column
@@ -214,7 +214,7 @@ Partial Public Class AttenuationGrid
             .DataType = GetType(System.String)
             .EnableHeaderMarkup = True
             .EnableFiltering = Style.Tbool.False
-            .EditorType = GetType(Windows.Forms.DataGridViewTextBoxColumn)
+            .EditorType = GetType(GridTextBoxXEditControl)
         End With
 
         _explosive_name_column = explosive_name_column
@@ -463,7 +463,7 @@ Partial Public Class AttenuationGrid
             .DataType = GetType(System.String)
             .EnableHeaderMarkup = True
             .EnableFiltering = Style.Tbool.False
-            .EditorType = GetType(Windows.Forms.DataGridViewTextBoxColumn)
+            .EditorType = GetType(GridTextBoxXEditControl)
             .CellStyles.Default.Alignment = Style.Alignment.MiddleLeft
 
         End With
@@ -551,7 +551,7 @@ Partial Public Class AttenuationGrid
 
 
         ' Column 0 is the exclude column because it is added first.
-        Me.PrimaryGrid.Columns(0).EditorType = GetType(System.Windows.Forms.DataGridViewCheckBoxCell)
+        Me.PrimaryGrid.Columns(0).EditorType = GetType(GridCheckBoxXEditControl)
         Me.PrimaryGrid.Columns(0).CellStyles.Default.Alignment = Style.Alignment.MiddleCenter
 
         Me.PreventNonNumericPaste = True
@@ -637,6 +637,7 @@ Partial Public Class AttenuationGrid
         ' density, 7 and 8 sensor PPV and distance, 9 to 11 charge weight, its root and calculated
         ' scaled distance, 12 equivalent pressure, 13 comments.
         If Not Me.IsSimpleDataEntry Then
+            Dim vod_offset As Integer = If(Me.IsPPVDataEntry, 0, 1)
 
             Dim hole_group_header As ColumnGroupHeader
             hole_group_header = New ColumnGroupHeader
@@ -653,7 +654,7 @@ Partial Public Class AttenuationGrid
                 .Name = "charge_group_header"
                 .HeaderText = My.Resources.UI_Strings.str_Charge4
                 .StartDisplayIndex = 5
-                .EndDisplayIndex = 6
+                .EndDisplayIndex = 6 + vod_offset
             End With
 
             Dim sensor_group_header As ColumnGroupHeader
@@ -661,8 +662,8 @@ Partial Public Class AttenuationGrid
             With sensor_group_header
                 .Name = "sensor_group_header"
                 .HeaderText = My.Resources.UI_Strings.str_Sensor
-                .StartDisplayIndex = 7
-                .EndDisplayIndex = 8
+                .StartDisplayIndex = 7 + vod_offset
+                .EndDisplayIndex = 8 + vod_offset
             End With
 
             Dim calculated_group_header As ColumnGroupHeader
@@ -670,8 +671,8 @@ Partial Public Class AttenuationGrid
             With calculated_group_header
                 .Name = "calculated_group_header"
                 .HeaderText = My.Resources.UI_Strings.str_Calculated
-                .StartDisplayIndex = 9
-                .EndDisplayIndex = 11
+                .StartDisplayIndex = 9 + vod_offset
+                .EndDisplayIndex = 11 + vod_offset
             End With
 
             Dim equivalent_group_header As ColumnGroupHeader
@@ -679,12 +680,12 @@ Partial Public Class AttenuationGrid
             With equivalent_group_header
                 .Name = "equivalent_group_header"
                 .HeaderText = My.Resources.UI_Strings.str_Equivalent_Values
-                .StartDisplayIndex = 12
+                .StartDisplayIndex = 12 + vod_offset
 
                 If (Me.IsPPVDataEntry) Then
                     .EndDisplayIndex = 12
                 Else
-                    .EndDisplayIndex = 13
+                    .EndDisplayIndex = 14
                 End If
             End With
 
@@ -817,12 +818,18 @@ Partial Public Class AttenuationGrid
         ' RowBindingList must be set before this is called. With events off, the removals are not
         ' reported to the grid, so RemoveSelectedRows takes the rows out of the grid itself.
         Me.RowBindingList.RaiseListChangedEvents = False
+        Dim indices_to_remove As New System.Collections.Generic.List(Of Integer)
         For Each row In Me.PrimaryGrid.SelectedRows
             If row.IsSelected Then
                 ' A selected row's Index is used as its position in RowBindingList. That holds
                 ' only while grid rows and list items stay in the same order.
-                Me.RowBindingList.RemoveAt(row.Index)
+                indices_to_remove.Add(row.Index)
             End If
+        Next
+        indices_to_remove.Sort()
+        indices_to_remove.Reverse()
+        For Each index_to_remove As Integer In indices_to_remove
+            Me.RowBindingList.RemoveAt(index_to_remove)
         Next
         MyBase.RemoveSelectedRows()
 
@@ -841,9 +848,9 @@ Partial Public Class AttenuationGrid
         Me.RowBindingList.RaiseListChangedEvents = False
         Me.s_row_binding_list.Clear()
         Me.PrimaryGrid.Rows.Clear()
+        Me.RowBindingList.RaiseListChangedEvents = True
         ' The grid ends with one blank item rather than empty.
         Me.s_row_binding_list.AddNew()
-        Me.RowBindingList.RaiseListChangedEvents = True
 
         RaiseEvent AttenuationDataUpdated(Me, Nothing)
     End Sub
@@ -866,7 +873,7 @@ Partial Public Class AttenuationGrid
         Dim number_of_rows_to_be_pasted As Integer
 
         'number of rows to be pasted is based on the clipboard contents
-        number_of_rows_to_be_pasted = My.Computer.Clipboard.GetText.Split(Environment.NewLine.ToCharArray.First).Count - Me.RowBindingList.Count + Me.PrimaryGrid.ActiveRow.RowIndex
+        number_of_rows_to_be_pasted = My.Computer.Clipboard.GetText.TrimEnd(ControlChars.Cr, ControlChars.Lf).Split(Environment.NewLine.ToCharArray.First).Count - Me.RowBindingList.Count + If(Me.PrimaryGrid.ActiveRow Is Nothing, 0, Me.PrimaryGrid.ActiveRow.RowIndex)
         ' The count is clipboard lines minus existing rows plus the active row index. For example,
         ' 3 lines pasted at active row 4 into a 5-row list give 3 - 5 + 4 = 2 new rows, so rows 4
         ' to 6 exist. Zero or less means the list is already long enough. The split uses only the
