@@ -163,7 +163,7 @@ Partial Public Class AttenuationControl
          bindingList(closestPoint).ExcludeValue = Not bindingList(closestPoint).ExcludeValue
          ' Clears the selection on every row first so that only the toggled row ends up selected.
          ' This assumes grid row indexes match binding list indexes.
-         Me.AttenuationGrid1.PrimaryGrid.SetSelectedRows(0, bindingList.Count - 1, False)
+         Me.AttenuationGrid1.PrimaryGrid.SetSelectedRows(0, bindingList.Count, False)
          ' Focuses the grid before scrolling and selecting so that the selection is visible to the
          ' user.
          Me.AttenuationGrid1.Select()
