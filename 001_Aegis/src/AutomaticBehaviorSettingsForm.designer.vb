@@ -27,7 +27,7 @@ Partial Class AutomaticBehaviorSettingsForm
         '
         'lable_title
         '
-        Me.lable_title.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Rectangle
+        Me.lable_title.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
         resources.ApplyResources(Me.lable_title, "lable_title")
         '
         'AutomaticBehaviorSettingsForm
