@@ -555,6 +555,7 @@ Public Class AxisDisplaySettings
             .MinorLineStyle = MinorLineStyle.Clone,
             .MajorStep = Me.MajorStep,
             .NoRounding = Me.NoRounding,
+            .ShowAxis = Me.ShowAxis,
             .ShowGridLabels = Me.ShowGridLabels,
             .ShowMajorGridLines = Me.ShowMajorGridLines,
             .ShowMinorGridLines = Me.ShowMinorGridLines,
