@@ -144,7 +144,7 @@ Public Class AxisDisplaySettingsSection
         MyBase.OnDisposeControl()
         ' Detaching keeps the settings object from holding a reference to this control after
         ' disposal.
-        RemoveHandler CType(_settings, System.ComponentModel.INotifyPropertyChanged).PropertyChanged, AddressOf OnPropertyChanged
+        If _settings IsNot Nothing Then RemoveHandler CType(_settings, System.ComponentModel.INotifyPropertyChanged).PropertyChanged, AddressOf OnPropertyChanged
     End Sub
 
     Private Sub TextAlignmentSelected(sender As Object, e As EventArgs)
