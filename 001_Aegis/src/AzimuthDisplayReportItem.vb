@@ -231,9 +231,9 @@ Public Class AzimuthDisplayReportItem
 
 		startPoint = New PointF(CSng(center.X + (radius * normCos)), CSng(center.Y + (radius * normSin)))
 		endPoint = New PointF(CSng(startPoint.X - (20 * normCos)), CSng(startPoint.Y - (20 * normSin)))
-		Using arrowPen As Pen = New Pen(Brushes.Red, 2) With {
+		Using arrowCap As AdjustableArrowCap = New AdjustableArrowCap(4, 4), arrowPen As Pen = New Pen(Brushes.Red, 2) With {
 				.DashStyle = DashStyle.Solid,
-				.CustomEndCap = New AdjustableArrowCap(4, 4)
+				.CustomEndCap = arrowCap
 			}
 			' Drawn from the inner point to the rim so the arrow cap sits on the rim.
 			g.DrawSafeLine(arrowPen, endPoint, startPoint)
@@ -282,9 +282,11 @@ Public Class AzimuthDisplayReportItem
 		' Then draw the marks from the azimuth round to the left of the display.
 		start = azimuth
 		If start Mod 10 <> 0 Then
-			' Round up so this loop starts at the first mark past the azimuth: 37 becomes 40.
-			start += (10 - start Mod 10)
+			' Round the same way as the right loop: 37 becomes 30.
+			start -= start Mod 10
 		End If
+		' The right loop already drew that mark, so begin one mark further on: 37 gives 20.
+		start -= 10
 		[end] = azimuth - 90
 		If [end] Mod 10 <> 0 Then
 			' VB Mod keeps the dividend's sign, so -53 Mod 10 is -3 and end becomes -50.
@@ -357,7 +359,9 @@ Public Class AzimuthDisplayReportItem
 	Private Sub drawCompassString(g As Graphics, c As Color, str As String, p As PointF, justify As StringAnchor, f As Font)
 		Dim offset As PointF
 		Using path As GraphicsPath = New GraphicsPath()
-			path.AddString(str, f.FontFamily, CType(f.Style, Integer), f.Size, p, New StringFormat())
+			Using sf As StringFormat = New StringFormat()
+				path.AddString(str, f.FontFamily, CType(f.Style, Integer), f.Size, p, sf)
+			End Using
 			Dim pathBB As RectangleF = path.GetBounds()
 			' Adds a 4 pixel gap between the label and its anchor point.
 			pathBB.Inflate(4, 4)
@@ -387,9 +391,10 @@ Public Class AzimuthDisplayReportItem
 
 			' Moves the chosen anchor of the text bounds onto p. Origin yields a zero shift.
 			Dim translate As PointF = getTranslateOffsetsForOffsetPoint(p, offset)
-			Dim translateMatrix As Matrix = New Matrix
-			translateMatrix.Translate(translate.X, translate.Y, MatrixOrder.Append)
-			path.Transform(translateMatrix)
+			Using translateMatrix As Matrix = New Matrix
+				translateMatrix.Translate(translate.X, translate.Y, MatrixOrder.Append)
+				path.Transform(translateMatrix)
+			End Using
 
 			Using stringBrush As Brush = New SolidBrush(c)
 				g.FillPath(stringBrush, path)
@@ -403,11 +408,11 @@ Public Class AzimuthDisplayReportItem
 	Private Function calculateDisplayBoundingBox(g As Graphics) As RectangleF
 		Dim covr As RectangleF = New RectangleF(Location, Size)
 		' Leaves a 25 pixel margin on each side for labels. An item 50 pixels or smaller in
-		' both directions gets no diameter and is crossed out.
+		' either direction gets no diameter and is crossed out.
 		covr.Inflate(-25, -25)
-		' The larger side is used as the diameter, so the square can run past the shrunk
-		' rectangle on its shorter side.
-		Dim diameter As Single = Math.Max(covr.Width, covr.Height)
+		' The smaller side is used as the diameter, so the square stays inside the shrunk
+		' rectangle.
+		Dim diameter As Single = Math.Min(covr.Width, covr.Height)
 		If diameter > 0 Then
 			' Create the coverage arc.
 			Dim coveredArea As RectangleF = New RectangleF(covr.X, covr.Y, diameter, diameter)
@@ -431,15 +436,18 @@ Public Class AzimuthDisplayReportItem
 
 	Private Sub drawAzimuthString(g As Graphics, center As PointF, azimuth As Integer)
 		Using path As GraphicsPath = New GraphicsPath()
-			path.AddString(String.Format(My.Resources.UI_Strings.String1113, azimuth), _azimuthFont.FontFamily, CType(_azimuthFont.Style, Integer), _azimuthFont.Size, center, New StringFormat())
+			Using sf As StringFormat = New StringFormat()
+				path.AddString(String.Format(My.Resources.UI_Strings.String1113, azimuth), _azimuthFont.FontFamily, CType(_azimuthFont.Style, Integer), _azimuthFont.Size, center, sf)
+			End Using
 
-			Dim translateMatrix As Matrix = New Matrix
-			' Centers the azimuth text on the dial center, whatever the font size.
-			Dim offset As PointF = getBoundingBoxCenter(path.GetBounds())
-			Dim translate As PointF = getTranslateOffsetsForOffsetPoint(New PointF(center.X, center.Y), offset)
-			translateMatrix.Reset()
-			translateMatrix.Translate(translate.X, translate.Y, MatrixOrder.Append)
-			path.Transform(translateMatrix)
+			Using translateMatrix As Matrix = New Matrix
+				' Centers the azimuth text on the dial center, whatever the font size.
+				Dim offset As PointF = getBoundingBoxCenter(path.GetBounds())
+				Dim translate As PointF = getTranslateOffsetsForOffsetPoint(New PointF(center.X, center.Y), offset)
+				translateMatrix.Reset()
+				translateMatrix.Translate(translate.X, translate.Y, MatrixOrder.Append)
+				path.Transform(translateMatrix)
+			End Using
 			g.FillPath(Brushes.Black, path)
 		End Using
 	End Sub
