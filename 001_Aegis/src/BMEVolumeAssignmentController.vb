@@ -191,6 +191,7 @@ Partial Public Class BMEVolumeAssignmentController
         ' Every mesh is reset to unassigned first, so any earlier assignment is discarded.
         AssignDefaultTreatedMeshes()
         For Each ring As RingEntity In SelectedRings
+            If ring Is Nothing Then Continue For
             Dim best_distance As Double = Double.PositiveInfinity
             Dim closest_mesh As AegisMesh = Nothing
             For Each mesh As AegisMesh In GeneratedMeshes
