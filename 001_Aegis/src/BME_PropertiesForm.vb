@@ -83,7 +83,7 @@ Public Class BME_PropertiesForm
                      Properties.ZoomInCommand) 'zoomin
                 .Add(cadViewportController, Properties.ZoomOutCommand,
                      Properties.ZoomOutCommand) 'zoomout
-                .Add(cadViewportController, Properties.ZoomFitDrawingExtents,
+                .Add(cadViewportController, Properties.ZoomCenterCommand,
                      Properties.ZoomCenterCommand) 'zoomcenter
                 .Add(cadViewportController, Properties.ZoomScaleCommand,
                      Properties.ZoomScaleCommand) 'zoomscale
