@@ -51,12 +51,19 @@ Public Class BMEvaluateControl
         textbox_name.DataBindings.Clear()
         textbox_name.DataBindings.Add(New Binding("Text", Controller, "EvaluationName", False, DataSourceUpdateMode.OnPropertyChanged))
 
+        RemoveHandler evaluateUACButton.Click, AddressOf OnEvaluateButtonClick
+        RemoveHandler evaluateButton.Click, AddressOf OnEvaluateButtonClick
         AddHandler evaluateUACButton.Click, AddressOf OnEvaluateButtonClick
         AddHandler evaluateButton.Click, AddressOf OnEvaluateButtonClick
 
+        RemoveHandler btn_browse.Click, AddressOf OnFindPatternFileClicked
+        RemoveHandler textbox_path.Validated, AddressOf ValidatedTextboxPath
         AddHandler btn_browse.Click, AddressOf OnFindPatternFileClicked
         AddHandler textbox_path.Validated, AddressOf ValidatedTextboxPath
 
+        RemoveHandler calculationCombobox.SelectedIndexChanged, AddressOf SelectedIndexChanged
+        RemoveHandler AttributesListBox.ItemCheck, AddressOf OnCheckedListboxAttributesItemCheck
+        RemoveHandler DisplayRingsTree.SelectedItemChanged, AddressOf DisplayRingsTreeSelectedItemChanged
         AddHandler calculationCombobox.SelectedIndexChanged, AddressOf SelectedIndexChanged
         AddHandler AttributesListBox.ItemCheck, AddressOf OnCheckedListboxAttributesItemCheck
         AddHandler DisplayRingsTree.SelectedItemChanged, AddressOf DisplayRingsTreeSelectedItemChanged
