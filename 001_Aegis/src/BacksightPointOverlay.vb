@@ -78,7 +78,9 @@ Public Class BacksightPointOverlay
                 Using linePen As New Pen(Color.Red, 2) With {.DashStyle = Drawing2D.DashStyle.Solid}
                     ' Centers a 10-pixel circle on the point. Example: a point at (100, 50) fills
                     ' the box starting at (95, 45).
-                    g.FillEllipse(New SolidBrush(Color.Red), backsight_point.X - 5, backsight_point.Y - 5, 10, 10)
+                    Using markerBrush As New SolidBrush(Color.Red)
+                        g.FillEllipse(markerBrush, backsight_point.X - 5, backsight_point.Y - 5, 10, 10)
+                    End Using
                 End Using
             End If
         Next
