@@ -56,7 +56,7 @@ Partial Public Class BaseGlobalDisplayUnitsControl
             If Not _units = value Then
                 _units = value
                 OnPropertyChanged("Units")
-                OnPropertyChanged("Units")
+                OnPropertyChanged("DisplayBaseUnits")
             End If
         End Set
     End Property
