@@ -69,9 +69,10 @@ Partial Public Class BasicColumnDisplaySettings
     End Property
 
     Public Overridable Function Clone() As BasicColumnDisplaySettings
-        ' The copy takes its state only through Load, so it holds exactly what Load copies.
+        ' The copy takes its state through Load, plus the display name, which Load does not copy.
         Dim ret As New BasicColumnDisplaySettings("", "")
         ret.Load(Me)
+        ret._displayName = _displayName
         Return ret
     End Function
     Public Overridable Function CloneBindableObject() As IBindableObject Implements IBindableObject.Clone
