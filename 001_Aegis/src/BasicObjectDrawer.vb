@@ -428,14 +428,16 @@ Public NotInheritable Class BasicObjectDrawer
 
         If polygon.PolygonHoles IsNot Nothing Then
             For Each hole As PolygonF In polygon.PolygonHoles
-                Dim holePath As GraphicsPath = New GraphicsPath()
-                Dim holePoints As PointF() = hole.Points.ToArray()
+                Using holePath As GraphicsPath = New GraphicsPath()
+                    Dim holePoints As PointF() = hole.Points.ToArray()
 
-                matrix.TransformPoints(holePoints)
-                holePath.AddPolygon(holePoints)
+                    matrix.TransformPoints(holePoints)
+                    holePath.AddPolygon(holePoints)
 
-                Dim holeRegion As Region = New Region(holePath)
-                g.SetClip(holeRegion, CombineMode.Exclude)
+                    Using holeRegion As Region = New Region(holePath)
+                        g.SetClip(holeRegion, CombineMode.Exclude)
+                    End Using
+                End Using
             Next
         End If
 
@@ -465,7 +467,9 @@ Public NotInheritable Class BasicObjectDrawer
 
             ' The label box is excluded after the background fill, so the hatch cannot paint over
             ' the text.
-            g.SetClip(New Region(rect), CombineMode.Exclude)
+            Using labelRegion As Region = New Region(rect)
+                g.SetClip(labelRegion, CombineMode.Exclude)
+            End Using
         End If
 
         If style.Hatch IsNot Nothing Then
@@ -479,6 +483,7 @@ Public NotInheritable Class BasicObjectDrawer
         End If
 
         g.Clip = clipArea
+        clipArea.Dispose()
     End Sub
 
     ''' <summary>
@@ -503,11 +508,12 @@ Public NotInheritable Class BasicObjectDrawer
             Using outlinePen
                 If polygon.PolygonHoles IsNot Nothing Then
                     For Each hole As PolygonF In polygon.PolygonHoles
-                        Dim holePath As GraphicsPath = New GraphicsPath()
-                        Dim holePoints As PointF() = hole.Points.ToArray()
-                        matrix.TransformPoints(holePoints)
-                        holePath.AddPolygon(holePoints)
-                        g.DrawSafePolygon(outlinePen, holePoints)
+                        Using holePath As GraphicsPath = New GraphicsPath()
+                            Dim holePoints As PointF() = hole.Points.ToArray()
+                            matrix.TransformPoints(holePoints)
+                            holePath.AddPolygon(holePoints)
+                            g.DrawSafePolygon(outlinePen, holePoints)
+                        End Using
                     Next
                 End If
 
@@ -517,6 +523,7 @@ Public NotInheritable Class BasicObjectDrawer
             End Using
 
             g.Clip = clipArea
+            clipArea.Dispose()
         End If
     End Sub
 
