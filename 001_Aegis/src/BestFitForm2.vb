@@ -281,6 +281,7 @@ Public Class BestFitForm2
         Using fillBrush As New SolidBrush(fillColor) '--Fill the color icon here
             g.FillRectangle(fillBrush, 1, CInt(bit.Height - 4 - 2), 4, 4)
         End Using
+        g.Dispose()
         Return bit
     End Function
 
@@ -449,6 +450,7 @@ Public Class BestFitForm2
     Private Sub Update_BF_Graph()
         Try
             Dim token As System.Threading.CancellationToken = Me._cancellationTokenSource.Token
+            Dim runModule As BestFitModule = Me._bestFitModule
             token.ThrowIfCancellationRequested()
 
             Me.SetWarningLabelMessage(My.Resources.UI_Strings.str_Computing_Best_Fit)
@@ -517,12 +519,13 @@ Public Class BestFitForm2
                         ' This callback runs on the UI thread, out of reach of the worker's outer
                         ' Catch, so failures and cancellation here are handled by this inner Try.
                         Try
-                            RemoveHandler Me._bestFitModule.Progress, AddressOf Me.BestFitModule_Progress
+                            RemoveHandler runModule.Progress, AddressOf Me.BestFitModule_Progress
                             Me.ProgressBar1.Text = My.Resources.UI_Strings.str_Adding_Mesh_to_Drawing
                             ' The volume calculation below runs on the UI thread, so DoEvents lets
                             ' the new text paint first.
                             Application.DoEvents()
 
+                            If token.IsCancellationRequested Then Exit Sub
                             Dim breakCadMesh As UU_CAD.CADMesh = New UU_CAD.CADMesh(isoMesh, If(Me.theBlast.Color.IsEmpty, Color.Orange, Me.theBlast.Color))
                             Me.theBlast.BreakMesh = New AegisMesh(breakCadMesh, My.Resources.UI_Strings.str_field_fit, AegisMesh.MeshType.Unspecified)
                             Me.theBlast.BreakMesh.Type = AegisMesh.MeshType.BreakMesh
@@ -530,9 +533,10 @@ Public Class BestFitForm2
                             Dim results As VolumeCalculationModule.VolumeCalculationResults = Me._volumeCalculationModule.GetOreVsHostRockVolumes(New AegisMesh(CType(Me.theBlast.BreakMesh, UU_CAD.CADMesh), My.Resources.UI_Strings.str_Break_Mesh, AegisMesh.MeshType.Unspecified), field, token)
 
                             ' A cancellation raised here is an OperationCanceledException and
-                            ' lands in the general Catch below, which clears the source.
+                            ' lands in the general Catch below, which ends the callback quietly.
                             token.ThrowIfCancellationRequested()
                             Me._synchronizationContext.Post(New System.Threading.SendOrPostCallback(Sub()
+                                    If token.IsCancellationRequested Then Exit Sub
                                     Application.DoEvents()
                                     Me.okButton.Enabled = True
                                     Me.ProgressBar1.Text = My.Resources.UI_Strings.str_Complete
@@ -556,16 +560,22 @@ Public Class BestFitForm2
                                     End If
                                 End Sub), Nothing)
                         Catch EX_wireframe As MissingWireframeException
-                            ' When the run was cancelled this throws before the error is shown.
-                            Me._cancellationTokenSource.Token.ThrowIfCancellationRequested()
+                            ' When the run was cancelled this returns before the error is shown.
+                            If token.IsCancellationRequested Then Exit Sub
                             Me._synchronizationContext.Post(New System.Threading.SendOrPostCallback(Sub()
+                                    If token.IsCancellationRequested Then Exit Sub
                                     Me.WarningLabel1.Message = EX_wireframe.Message
                                     Me.WarningLabel1.Image = NotificationLabel.ImageType.Errors
                                     Me.UpdateMissingWarningLabel(False, True)
                                     Me._cancellationTokenSource = Nothing
                                 End Sub), Nothing)
                         Catch EX As Exception
-                            ' Any other failure ends the run quietly with OK still disabled.
+                            ' A cancelled run ends quietly; any other failure is shown with OK
+                            ' still disabled.
+                            If token.IsCancellationRequested Then Exit Sub
+                            Me.WarningLabel1.Message = EX.Message
+                            Me.WarningLabel1.Image = NotificationLabel.ImageType.Errors
+                            Me.UpdateMissingWarningLabel(False, True)
                             Me._cancellationTokenSource = Nothing
                         End Try
                     End Sub), Nothing)
