@@ -85,8 +85,9 @@ Public Partial Class BinaryReport
         ' Only older targets are rebuilt: the block is decompressed and reserialized in that
         ' release's layout. At calmeZo.Aegis.Base.Version.MostRecent the stored bytes go out unchanged.
         If saveAsReleaseVersion < calmeZo.Aegis.Base.Version.MostRecent Then
-            Dim reportToWrite As Report = Me.RehydrateReport
-            binaryToWrite = ZipHelper.Compress(reportToWrite.ToArray(saveAsReleaseVersion))
+            Using reportToWrite As Report = Me.RehydrateReport
+                binaryToWrite = ZipHelper.Compress(reportToWrite.ToArray(saveAsReleaseVersion))
+            End Using
         End If
 
         writer.Write(Me.Name)
