@@ -42,6 +42,7 @@ Public Class BlastCollection
             'Remove them from every slot
             'Remove them from every charge.
             Dim index = e.OldStartingIndex
+            If e.Action = NotifyCollectionChangedAction.Remove Then
             For Each ringSet In _scenario.RingSets
 
                 For Each r In ringSet.RingEntities
@@ -61,21 +62,13 @@ Public Class BlastCollection
                                 Next
                             End If
                         Next
-                        If r.Ring.Slot IsNot Nothing Then
-                            For Each sd In r.Ring.Slot.Decks
-                                ' Slot decks keep their BlastId; only the sequences of their
-                                ' charges are reset.
-                                If sd.BlastId = index Then
-                                    For Each charge In sd.Charges
-                                        charge.Sequence = -1
-                                    Next
-                                End If
-                            Next
-                        End If
+                        ' Slot decks hold charges of the slot's holes, renumbered above; a deck's
+                        ' BlastId follows its charges.
                     End If
 
                 Next
             Next
+            End If
 
             'We need to remove any Comparisons that are connected to the deleted blast!
             Dim invalidComparisons As New List(Of Comparison)
