@@ -60,6 +60,7 @@ Public Class BlastColorChargeScreenElement
                 If Blasts Is Nothing Then
                     'dont blast, everything is visible
                     ChargePolylines = holes
+                    UnavailableChargePolylines.Clear()
                     Exit Sub
                 End If
 
@@ -109,6 +110,8 @@ Public Class BlastColorChargeScreenElement
 
         If Me.Blasts Is Nothing AndAlso _blast_copy Is Nothing Then
             Return False
+        ElseIf Me.Blasts Is Nothing Then
+            Return True
         Else
             Return Not Blasts.VisuallySequenceEquivalent(_blast_copy)
         End If
@@ -116,7 +119,11 @@ Public Class BlastColorChargeScreenElement
 
     Private Sub CopyBlast()
         ' A deep copy keeps later in-place edits to the blasts detectable as differences.
-        _blast_copy = Me.Blasts.DeepCopy
+        If Me.Blasts Is Nothing Then
+            _blast_copy = Nothing
+        Else
+            _blast_copy = Me.Blasts.DeepCopy
+        End If
     End Sub
 
 #End Region
