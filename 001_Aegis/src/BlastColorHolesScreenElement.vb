@@ -89,8 +89,8 @@ Public Class BlastColorHolesScreenElement
 
             Dim unavailableholes = New List(Of Hole)()
             For Each h In allholes
-                ' A hole is unavailable only when none of its charges is unhidden.
-                If False = Me.Blasts.HoleContainsUnhiddenCharges(h) Then
+                ' A hole is unavailable only when none of its charges is unhidden; without blasts none is.
+                If Me.Blasts IsNot Nothing AndAlso False = Me.Blasts.HoleContainsUnhiddenCharges(h) Then
                     unavailableholes.Add(h)
                 End If
             Next
@@ -105,6 +105,8 @@ Public Class BlastColorHolesScreenElement
 
         If Me.Blasts Is Nothing AndAlso _blast_copy Is Nothing Then
             Return False
+        ElseIf Me.Blasts Is Nothing Then
+            Return True
         Else
             Return Not Me.Blasts.VisuallySequenceEquivalent(_blast_copy)
         End If
@@ -114,7 +116,7 @@ Public Class BlastColorHolesScreenElement
         ' The cache is cleared with each new snapshot, so the next GetUnavailableHoles call
         ' rebuilds it against the current blasts.
         _cachedUnavailableHoles = Nothing
-        _blast_copy = Me.Blasts.DeepCopy
+        _blast_copy = If(Me.Blasts Is Nothing, Nothing, Me.Blasts.DeepCopy)
     End Sub
 
 #End Region
