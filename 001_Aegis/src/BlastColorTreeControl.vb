@@ -50,9 +50,6 @@ Public Class BlastColorTreeControl
         Protected Overrides Sub OnNodeDoubleClick(e As EventArgs)
             MyBase.OnNodeDoubleClick(e)
             RaiseEvent DoubleClick(Me, New RingsetChangeEventArgs(RingSet))
-            ' This runs after the event, so it overrides any Enabled value a handler set during
-            ' ActiveRingSetChangeRequested.
-            MyBase.Enabled = True
         End Sub
 
         Public Delegate Sub RingsetChangeEventHandler(sender As Object, e As RingsetChangeEventArgs)
@@ -178,7 +175,6 @@ Public Class BlastColorTreeControl
         End Sub
 
         Private Sub BlastNameCell_EditCompleted(sender As Object, e As EventArgs)
-            StartNameEdit()
         End Sub
 
         Private Sub MenuItemActions_Clear(sender As Object, e As EventArgs)
