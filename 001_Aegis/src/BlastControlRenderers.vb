@@ -74,7 +74,9 @@ Public Class AbstractBlastRenderer : Inherits NodeSystemRenderer
    e.Graphics.DrawRectangle(Pens.Blue, ringBounds)
   Else
    ' Render grid lines
-   e.Graphics.DrawRectangle(CreateGridLinePen(), ringBounds)
+   Using gridPen As Pen = CreateGridLinePen()
+    e.Graphics.DrawRectangle(gridPen, ringBounds)
+   End Using
   End If
   ringRow.RingRenderer.Bounds = ringBounds
   ringRow.RingRenderer.Draw(e.Graphics, True)
@@ -105,7 +107,9 @@ Public Class AbstractBlastRenderer : Inherits NodeSystemRenderer
   For i As Integer = 1 To node.Cells.Count - 1
    rect = GetCellBounds(node, i)
    DrawBackgroundStripe(e, rect, rowIndex)
-   e.Graphics.DrawRectangle(CreateGridLinePen(), rect)
+   Using gridPen As Pen = CreateGridLinePen()
+    e.Graphics.DrawRectangle(gridPen, rect)
+   End Using
   Next
  End Sub
 #End Region
