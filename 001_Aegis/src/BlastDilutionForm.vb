@@ -307,6 +307,8 @@ Public Class BlastDilutionForm
         ' A new source per run, so cancelling the old run never affects the new one.
         _cancellationTokenSource = New System.Threading.CancellationTokenSource()
 
+        Dim cts = _cancellationTokenSource
+
         ProgressBar1.Visible = True
         ProgressBar1.ProgressType = DevComponents.DotNetBar.eProgressItemType.Standard
 
@@ -319,7 +321,7 @@ Public Class BlastDilutionForm
 
                     Dim delta = Me.ComputeResolution
 
-                    Dim token = _cancellationTokenSource.Token
+                    Dim token = cts.Token
 
                     _blast.computeTransform()
 
@@ -591,7 +593,11 @@ Public Class BlastDilutionForm
 
                                      ' Clearing the token source marks that no run is in progress,
                                      ' so the next DoBuild skips the cancel and Join.
-                                     _cancellationTokenSource = Nothing
+                                     If _cancellationTokenSource Is cts Then
+
+                                         _cancellationTokenSource = Nothing
+
+                                     End If
 
                                      invalid_meshes = vol_result.ErrorMeshes
 
@@ -615,7 +621,7 @@ Public Class BlastDilutionForm
 
                 Catch ex As MissingWireframeException
 
-                    _cancellationTokenSource.Token.ThrowIfCancellationRequested()
+                    If cts.IsCancellationRequested Then Return
 
                     'set warning and update user-interface
                     syncCtx.Post(Sub()
@@ -626,7 +632,11 @@ Public Class BlastDilutionForm
 
                                      UpdateStatus(False, True)
 
-                                     _cancellationTokenSource = Nothing
+                                     If _cancellationTokenSource Is cts Then
+
+                                         _cancellationTokenSource = Nothing
+
+                                     End If
 
                                  End Sub, Nothing)
 
