@@ -22,7 +22,7 @@ Public Module BlastExtensions
 		b.Charges.Clear()
 		For Each rst As RingSet In s.RingSets
 			For Each rng As RingEntity In rst.RingEntities
-				If rng.Ring Is Nothing Then Return
+				If rng.Ring Is Nothing Then Continue For
 				' A ring's own holes and its slot's holes are scanned together, because
 				' charges in either can belong to the blast.
 				Dim listHoles As New List(Of Hole)(rng.Ring.Holes)
@@ -51,6 +51,7 @@ Public Module BlastExtensions
 			Return massByExplosive
 		End If
 		For Each c As Charge In b.Charges
+			If c.Explosive Is Nothing Then Continue For
 			If Not massByExplosive.ContainsKey(c.Explosive) Then
 				massByExplosive.Add(c.Explosive, c.mass)
 			Else
