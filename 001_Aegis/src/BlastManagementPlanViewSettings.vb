@@ -96,6 +96,8 @@ Partial Public Class BlastManagementPlanViewSettings
             Return mShowGridLayer
         End Get
         Set(value As Boolean)
+            ' The default grid is created before the flag is set, so its sync cannot overwrite value.
+            Dim _gridDisplaySettings = GridDisplaySettings
             If value = mShowGridLayer Then
                 Return
             End If
@@ -293,11 +295,14 @@ Partial Public Class BlastManagementPlanViewSettings
                 Return
             End If
 
+            If mMultiRingsetBlastHolesDrawingSettings IsNot Nothing Then
+                RemoveHandler mMultiRingsetBlastHolesDrawingSettings.PropertyChanged, AddressOf MultiBlastHoleDrawingSettingsChanged
+            End If
             mMultiRingsetBlastHolesDrawingSettings = value
             If mMultiRingsetBlastHolesDrawingSettings IsNot Nothing Then
                 ' Any change inside the multi-blast settings is reported as a change of
                 ' MultiBlastHoleDrawingSettings.
-                AddHandler mMultiRingsetBlastHolesDrawingSettings.PropertyChanged, Sub() OnPropertyChanged(PI_MULTI_BLAST_HOLE_DRAWING_SETTINGS)
+                AddHandler mMultiRingsetBlastHolesDrawingSettings.PropertyChanged, AddressOf MultiBlastHoleDrawingSettingsChanged
             End If
 
             OnPropertyChanged("MultiBlastHoleDrawingSettings")
@@ -318,6 +323,9 @@ Partial Public Class BlastManagementPlanViewSettings
                 Return
             End If
 
+            If (Not IsNothing(mHolesLabelsStyle)) Then
+                RemoveHandler mHolesLabelsStyle.PropertyChanged, AddressOf HolesLabelsStyleChanged
+            End If
             mHolesLabelsStyle = value
             If (Not IsNothing(mHolesLabelsStyle)) Then
                 ' Changes inside the label style are forwarded as a HolesLabelsStyle change.
@@ -393,6 +401,9 @@ Partial Public Class BlastManagementPlanViewSettings
     End Sub
     Private Sub HolesLabelsStyleChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
         OnPropertyChanged(NameOf(HolesLabelsStyle))
+    End Sub
+    Private Sub MultiBlastHoleDrawingSettingsChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
+        OnPropertyChanged(PI_MULTI_BLAST_HOLE_DRAWING_SETTINGS)
     End Sub
     ''' <summary>
     ''' Any property change on the hole settings recomputes the overlays, not only a change of
