@@ -155,6 +155,7 @@ Public Class BlastManagementRingViewSettings
         Me.ScaleSettings.Load(l_settings.ScaleSettings)
         Me.GridDisplaySettings.Load(l_settings.GridDisplaySettings)
         Me.HoleTextSettings.Load(l_settings.HoleTextSettings)
+        Me.ShowHull = l_settings.ShowHull
 
         RaiseEvent DisplaySettingsUpdateEnded(Me, Nothing)
     End Sub
