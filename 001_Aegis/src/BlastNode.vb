@@ -209,9 +209,14 @@ Public Class BlastNode
             End If
         End Get
         Set(value As Boolean)
-            ' Any assigned value, including False, makes this blast the scenario's active blast.
+            ' True makes this blast the scenario's active blast. False clears the active blast when
+            ' it is this blast.
             If Me._scenario IsNot Nothing Then
-                Me._scenario.ActiveBlast = Me._blast
+                If value Then
+                    Me._scenario.ActiveBlast = Me._blast
+                ElseIf Me._scenario.ActiveBlast Is Me._blast Then
+                    Me._scenario.ActiveBlast = Nothing
+                End If
             End If
         End Set
     End Property
