@@ -205,6 +205,7 @@ Public Class BlastPlanView
                 RemoveHandler _displaySettings.DisplaySettingsUpdateEnded, AddressOf OnDisplaySettingsUpdateEnded
             End If
 
+            Dim hadSettings As Boolean = _displaySettings IsNot Nothing
             _displaySettings = value
 
             If _displaySettings IsNot Nothing Then
@@ -217,6 +218,18 @@ Public Class BlastPlanView
 
             If _displaySettings IsNot Nothing Then
                 AddHandler _displaySettings.DisplaySettingsUpdateEnded, AddressOf OnDisplaySettingsUpdateEnded
+            End If
+
+            If _displaySettings IsNot Nothing AndAlso _ringsetHolesScreenElement IsNot Nothing Then
+                _ringsetHolesScreenElement.Settings = _displaySettings.HolePositionSettings
+            End If
+
+            If _displaySettings IsNot Nothing AndAlso _ringsetScreenElement IsNot Nothing Then
+                _ringsetScreenElement.Settings = _displaySettings.RingMarkerPositionSettings
+            End If
+
+            If hadSettings Then
+                Setup()
             End If
         End Set
     End Property
@@ -341,6 +354,9 @@ Public Class BlastPlanView
             ' The screen elements get the new ring set before Setup, because the layers built
             ' there bind to these elements.
             RingsetHolesScreenElement.Ringset = If(_interactionObject IsNot Nothing AndAlso _interactionObject.ActiveRingset IsNot Nothing, _interactionObject.ActiveRingset, Nothing)
+            If _interactionObject IsNot Nothing Then
+                RingsetHolesScreenElement.Blasts = _interactionObject.Blasts
+            End If
 
             RingsetScreenElement.Ringset = If(_interactionObject IsNot Nothing AndAlso _interactionObject.ActiveRingset IsNot Nothing, _interactionObject.ActiveRingset, Nothing)
             RingsLayer.ActiveRing = If(_interactionObject IsNot Nothing AndAlso _interactionObject.ActiveRing IsNot Nothing, _interactionObject.ActiveRing, Nothing)
