@@ -745,9 +745,9 @@ Public Class BlastPlanViewItem
         Dim displaySettingsJson As String = JSONHelper.Serialize(Serialization.BlastPlanViewItemDisplaySettingsDP.GetDataPackage(Me.DisplaySettings), JSONHelper.DefaultJSONSerializationSettingsDefaultAndNullValues)
         writer.Write(displaySettingsJson)
         If Double.IsNaN(_explosiveOpacity) OrElse Double.IsPositiveInfinity(_explosiveOpacity) OrElse Double.IsNegativeInfinity(_explosiveOpacity) OrElse _explosiveOpacity < 0 Then
-            writer.Write(0)
+            writer.Write(0.0)
         ElseIf _explosiveOpacity > 100 Then
-            writer.Write(100)
+            writer.Write(100.0)
         Else
             writer.Write(_explosiveOpacity)
         End If
