@@ -100,7 +100,7 @@ Public Class BlastPlanViewItemDisplaySettings
 	''' <summary>
 	''' 'Default Polyline (Grid, Design, Section etc) Settings
 	''' </summary>
-	Public Const PiPolylineRenderSettings As String = "WireframeRenderSettings"
+	Public Const PiPolylineRenderSettings As String = "PolylineRenderSettings"
 	Public Property PolylineRenderSettings As Settings.New_Project_Settings.Misc._Settings_Objects.Polyline_Settings.PolylineRenderSettings
 		Get
 			If m_PolylineRenderSettings Is Nothing Then m_PolylineRenderSettings = New Settings.New_Project_Settings.Misc._Settings_Objects.Polyline_Settings.PolylineRenderSettings
