@@ -213,7 +213,7 @@ Public Class BlastRingViewControl
         ' 10 stores 0.254.
         Dim offsetValue = ViewModel.Offset
         Dim cvt As LengthConverter = New LengthConverter(Length.Unit.Meter, Length.Unit.Inch)
-        If GlobalSettings.ActiveProject.Metric = False Then
+        If GlobalSettings.ActiveProject?.Metric = False Then
             offsetValue = cvt.ConvertFromBase(offsetValue)
         End If
 
@@ -222,7 +222,7 @@ Public Class BlastRingViewControl
         ' A cancelled, empty or unparseable entry leaves the offset unchanged. Parsing follows the
         ' current culture.
         If String.IsNullOrEmpty(s) OrElse Not Double.TryParse(s, v) Then Return
-        If GlobalSettings.ActiveProject.Metric = False Then
+        If GlobalSettings.ActiveProject?.Metric = False Then
             v = cvt.ConvertToBase(v)
         End If
         ViewModel.Offset = v
