@@ -124,7 +124,6 @@ Partial Public Class BlastSequenceControl
                         Dim rNode As New BlastRingRow(r.Id, My.Resources.ring_16x16, rr, True)
                         rsNode.Nodes.Add(rNode)
                         rNode.Tag = re
-                        _2dRings.Add(rr)
                         If Not _meshes Is Nothing Then rr.Meshes = _meshes
 
                         For Each h As Hole In r.Holes
@@ -291,8 +290,6 @@ Partial Public Class BlastSequenceControl
                 SequencingAndTimingModule.SequenceEachChargeInBlast()
 
                 If okToCheck Then updateAllRows()
-
-                MyBase.OnBeforeCheck(e)
             End If
         End If
     End Sub
