@@ -550,7 +550,7 @@ Partial Public Class BlastTimingControl
 				' An undefined or overflowing width shows a red message in the cell instead of a
 				' bar.
 				If Double.IsNaN(width) OrElse Double.IsInfinity(width) Then
-					g.DrawString(My.Resources.UI_Strings.str_Cannot_calculate_timing_chart_due_to, timingControl.Font, New SolidBrush(Color.Red), New PointF(Me.Bounds.X + 1, Me.Bounds.Y + 1))
+					g.DrawString(My.Resources.UI_Strings.str_Cannot_calculate_timing_chart_due_to, timingControl.Font, Brushes.Red, New PointF(Me.Bounds.X + 1, Me.Bounds.Y + 1))
 					Return ' If calculation overflows do not draw
 				End If
 
