@@ -210,7 +210,7 @@ Partial Public Class BlastTimingItem
         Set(value As Boolean)
             If _showReferenceLine = value Then Return
             _showReferenceLine = value
-            OnPropertyChanged(PI_SHOW_RING_MARKER_LINES)
+            OnPropertyChanged(PI_SHOW_REFERENCE_LINE)
         End Set
     End Property
     Public Const PI_SHOW_REFERENCE_LINE As String = NameOf(ShowReferenceLine)
@@ -223,7 +223,7 @@ Partial Public Class BlastTimingItem
         Set(value As Color)
             If _referenceLineColor = value Then Return
             _referenceLineColor = value
-            OnPropertyChanged(PI_SHOW_REFERENCE_LINE)
+            OnPropertyChanged(PI_REFERENCE_LINE_COLOR)
         End Set
     End Property
     Public Const PI_REFERENCE_LINE_COLOR As String = NameOf(ReferenceLineColor)
@@ -236,7 +236,7 @@ Partial Public Class BlastTimingItem
         Set(value As Integer)
             If _referenceLineWidth = value Then Return
             _referenceLineWidth = value
-            OnPropertyChanged(PI_SHOW_REFERENCE_LINE)
+            OnPropertyChanged(PI_REFERENCE_LINE_Width)
         End Set
     End Property
     Public Const PI_REFERENCE_LINE_Width As String = NameOf(ReferenceLineWidth)
@@ -263,7 +263,7 @@ Partial Public Class BlastTimingItem
         Set(value As Boolean)
             If _showInternalBorder = value Then Return
             _showInternalBorder = value
-            OnPropertyChanged(PI_SHOW_RING_NAME_HEADERS)
+            OnPropertyChanged(PI_SHOW_INTERNAL_BORDER)
         End Set
     End Property
     Public Const PI_SHOW_INTERNAL_BORDER As String = NameOf(ShowInternalBorder)
@@ -538,7 +538,8 @@ Partial Public Class BlastTimingItem
         Set(value As System.Drawing.Font)
             If value Is _ringNameHeaderFont Then Return
             _ringNameHeaderFont = value
-            OnPropertyChanged(PI_FONT)
+            _bestFitDone = False
+            OnPropertyChanged(PI_RING_NAME_HEADER_FONT)
         End Set
     End Property
     Public Const PI_RING_NAME_HEADER_FONT As String = NameOf(RingNameHeaderFont)
@@ -1522,7 +1523,7 @@ Partial Public Class BlastTimingItem
             _ringMarkerOffset = Convert.ToSingle(_cellHeight / 2.0F)
             _circleOffsetX = 0.0F
         Else
-            _circleOffsetX = Convert.ToSingle((_cellHeight - _cellWidth) / 2.0F)
+            _circleOffsetX = Convert.ToSingle((_cellWidth - _voidHoleDiameter) / 2.0F)
             _circleOffsetY = 0.0F
             _ringMarkerOffset = Convert.ToSingle(_cellHeight / 2.0F)
         End If
@@ -1531,9 +1532,10 @@ Partial Public Class BlastTimingItem
 
 #Region "Drawing"
     Private Sub drawInternalBorder(g As Graphics)
-        Dim internalBorderPen As New Pen(InternalBorderColor, InternalBorderLineWidth)
-        internalBorderPen.DashStyle = InternalBorderLineStyle
-        GraphicsExtensions.DrawSafeRectangle(g, internalBorderPen, _internalLocation.X, _internalLocation.Y, _tableWidth, _tableHeight)
+        Using internalBorderPen As New Pen(InternalBorderColor, InternalBorderLineWidth)
+            internalBorderPen.DashStyle = InternalBorderLineStyle
+            GraphicsExtensions.DrawSafeRectangle(g, internalBorderPen, _internalLocation.X, _internalLocation.Y, _tableWidth, _tableHeight)
+        End Using
     End Sub
 
     ''' <summary>
@@ -1569,7 +1571,9 @@ Partial Public Class BlastTimingItem
             itemLocation = Location
             legendLeft = (itemLocation.X + _size.Width) - _legendWidth - LegendPadding
         End If
-        GraphicsExtensions.DrawSafeRectangle(g, New Pen(GridlineColor), legendLeft, legendTop, _legendWidth, _legendHeight)
+        Using legendPen As New Pen(GridlineColor)
+            GraphicsExtensions.DrawSafeRectangle(g, legendPen, legendLeft, legendTop, _legendWidth, _legendHeight)
+        End Using
         drawLegendRows(g, legendLeft, legendTop)
     End Sub
 
@@ -1609,7 +1613,7 @@ Partial Public Class BlastTimingItem
             offset = _legendRowHeight - diameter
         End If
         drawVoidHoleSymbol(g, legendLeft + _legendCellWidth + offset - diameter / 2.0F, legendTop + _legendRowHeight * row, "", diameter, LegendFont)
-        g.DrawString(My.Resources.UI_Strings.str_Void_Hole_Empty, LegendFont, New SolidBrush(Color.Black), legendLeft + 3.0F * _legendCellWidth, legendTop + _legendRowHeight * row)
+        g.DrawString(My.Resources.UI_Strings.str_Void_Hole_Empty, LegendFont, Brushes.Black, legendLeft + 3.0F * _legendCellWidth, legendTop + _legendRowHeight * row)
     End Sub
 
     Private Sub drawLegendUnblastedHoleRow(g As Graphics, legendLeft As Single, legendTop As Single, row As Integer)
@@ -1621,12 +1625,12 @@ Partial Public Class BlastTimingItem
             offset = _legendRowHeight - diameter
         End If
         drawUnblastedHoleSymbol(g, legendLeft + _legendCellWidth + offset - diameter / 2.0F, legendTop + _legendRowHeight * row, 0)
-        g.DrawString(My.Resources.UI_Strings.str_Unblasted_Hole, LegendFont, New SolidBrush(Color.Black), legendLeft + 3.0F * _legendCellWidth, legendTop + _legendRowHeight * row)
+        g.DrawString(My.Resources.UI_Strings.str_Unblasted_Hole, LegendFont, Brushes.Black, legendLeft + 3.0F * _legendCellWidth, legendTop + _legendRowHeight * row)
     End Sub
 
     Private Sub drawLegendRow(g As Graphics, legendLeft As Single, legendTop As Single, row As Integer, backColor As Color, cellText As String, description As String)
         drawCell(g, legendLeft + _legendCellWidth, legendTop + _legendRowHeight * row, _legendCellWidth, _legendRowHeight, cellText, backColor, LegendFont)
-        g.DrawString(description, LegendFont, New SolidBrush(Color.Black), legendLeft + 3.0F * _legendCellWidth, legendTop + _legendRowHeight * row)
+        g.DrawString(description, LegendFont, Brushes.Black, legendLeft + 3.0F * _legendCellWidth, legendTop + _legendRowHeight * row)
     End Sub
 
     Private Sub drawHoleCells(g As Graphics, holeIndex As Integer, ringIndex As Integer, offset As Integer)
@@ -1666,10 +1670,14 @@ Partial Public Class BlastTimingItem
     End Sub
 
     Private Sub drawCell(g As Graphics, cellLeft As Single, cellTop As Single, cellWidth As Single, cellHeight As Single, text As String, backColor As Color, textFont As System.Drawing.Font)
-        g.FillRectangle(New SolidBrush(backColor), cellLeft, cellTop, cellWidth, cellHeight)
-        GraphicsExtensions.DrawSafeRectangle(g, New Pen(GridlineColor, GridlineWidth), cellLeft, cellTop, cellWidth, cellHeight)
+        Using backBrush As New SolidBrush(backColor)
+            g.FillRectangle(backBrush, cellLeft, cellTop, cellWidth, cellHeight)
+        End Using
+        Using gridPen As New Pen(GridlineColor, GridlineWidth)
+            GraphicsExtensions.DrawSafeRectangle(g, gridPen, cellLeft, cellTop, cellWidth, cellHeight)
+        End Using
         Dim textSize As SizeF = g.MeasureString(text, textFont)
-        g.DrawString(text, textFont, New SolidBrush(Color.Black), cellLeft + (cellWidth - textSize.Width) / 2.0F, cellTop)
+        g.DrawString(text, textFont, Brushes.Black, cellLeft + (cellWidth - textSize.Width) / 2.0F, cellTop)
     End Sub
 
     Private Sub drawVoidHole(g As Graphics, holeIndex As Integer, ringIndex As Integer, offset As Integer, holeId As String)
@@ -1679,7 +1687,9 @@ Partial Public Class BlastTimingItem
     End Sub
 
     Private Sub drawVoidHoleSymbol(g As Graphics, circleLeft As Single, circleTop As Single, text As String, diameter As Single, textFont As System.Drawing.Font)
-        GraphicsExtensions.DrawSafeEllipse(g, New Pen(VoidHoleColor), circleLeft, circleTop, diameter, diameter)
+        Using voidHolePen As New Pen(VoidHoleColor)
+            GraphicsExtensions.DrawSafeEllipse(g, voidHolePen, circleLeft, circleTop, diameter, diameter)
+        End Using
         Dim textSize As SizeF = g.MeasureString(text, Font)
         g.DrawString(text, textFont, Brushes.Black, circleLeft + diameter / 2.0F - textSize.Width / 2.0F, circleTop + diameter / 2.0F - textSize.Height / 2.0F)
     End Sub
@@ -1690,21 +1700,22 @@ Partial Public Class BlastTimingItem
         ' below the cell top.
         Dim dotLeft As Single = HorizontalCellPadding + _internalLocation.X + _cellStepWidth * (holeIndex + offset) + (_cellWidth - diameter) / 2.0F + _ringNameHeaderColumns * (HorizontalCellPadding + _ringNameHeaderWidth)
         Dim dotTop As Single = _internalLocation.Y + _cellStepHeight * ringIndex + VerticalCellPadding + (_cellStepHeight - VerticalCellPadding - diameter) / 2.0F
-        g.FillEllipse(New SolidBrush(Color.Black), dotLeft, dotTop, diameter, diameter)
+        g.FillEllipse(Brushes.Black, dotLeft, dotTop, diameter, diameter)
     End Sub
 
     Private Sub drawUnblastedHoleSymbol(g As Graphics, dotLeft As Single, dotTop As Single, reserved As Integer)
         Dim diameter As Integer = 5
-        g.FillEllipse(New SolidBrush(Color.Black), dotLeft, dotTop, diameter, diameter)
+        g.FillEllipse(Brushes.Black, dotLeft, dotTop, diameter, diameter)
     End Sub
 
     Private Sub drawRingMarkerLine(g As Graphics, ringIndex As Integer)
         Dim startX As Single = _internalLocation.X
         Dim endX As Single = _internalLocation.X + _tableWidth
         Dim lineY As Single = _internalLocation.Y + _cellStepHeight * ringIndex + _ringMarkerOffset + VerticalCellPadding
-        Dim ringMarkerLinePen As New Pen(RingMarkerLineColor, RingMarkerLineWidth)
-        ringMarkerLinePen.DashStyle = RingMarkerLineStyle
-        GraphicsExtensions.DrawSafeLine(g, ringMarkerLinePen, startX, lineY, endX, lineY)
+        Using ringMarkerLinePen As New Pen(RingMarkerLineColor, RingMarkerLineWidth)
+            ringMarkerLinePen.DashStyle = RingMarkerLineStyle
+            GraphicsExtensions.DrawSafeLine(g, ringMarkerLinePen, startX, lineY, endX, lineY)
+        End Using
     End Sub
 
     Private Sub drawRingNameHeader(g As Graphics, ringIndex As Integer)
@@ -1712,18 +1723,19 @@ Partial Public Class BlastTimingItem
         Dim halfHeight As Single = Convert.ToSingle(textSize.Height / 2.0F)
         ' The text is raised by its full height from the marker line, so its bottom edge rests
         ' on the ring marker line.
-        g.DrawString(_ringNameHeaders(ringIndex), RingNameHeaderFont, New SolidBrush(Color.Black), HorizontalCellPadding + _internalLocation.X + _circleOffsetX, _internalLocation.Y + _cellStepHeight * ringIndex + _ringMarkerOffset - halfHeight + VerticalCellPadding - textSize.Height / 2.0F)
+        g.DrawString(_ringNameHeaders(ringIndex), RingNameHeaderFont, Brushes.Black, HorizontalCellPadding + _internalLocation.X, _internalLocation.Y + _cellStepHeight * ringIndex + _ringMarkerOffset - halfHeight + VerticalCellPadding - textSize.Height / 2.0F)
     End Sub
 
     Private Sub drawReferenceLine(g As Graphics)
-        Dim referenceLinePen As New Pen(ReferenceLineColor, ReferenceLineWidth)
-        referenceLinePen.DashStyle = ReferenceLineStyle
-        ' This x is the centre of column LeftCount - 1, the last left-side column. Column k
-        ' starts at X + HorizontalCellPadding + k * _cellStepWidth. With LeftCount 3,
-        ' _cellWidth 40 and padding 10 the line sits 3 * 50 - 20 = 130 from the table's left,
-        ' which equals 10 + 2 * 50 + 20.
-        Dim horizontalPosition As Single = _internalLocation.X + _maxLayouts.LeftCount * _cellStepWidth - _cellWidth / 2.0F + _ringNameHeaderColumns * (HorizontalCellPadding + _ringNameHeaderWidth)
-        GraphicsExtensions.DrawSafeLine(g, referenceLinePen, horizontalPosition, _internalLocation.Y, horizontalPosition, _internalLocation.Y + _tableHeight)
+        Using referenceLinePen As New Pen(ReferenceLineColor, ReferenceLineWidth)
+            referenceLinePen.DashStyle = ReferenceLineStyle
+            ' This x is the centre of column LeftCount - 1, the last left-side column. Column k
+            ' starts at X + HorizontalCellPadding + k * _cellStepWidth. With LeftCount 3,
+            ' _cellWidth 40 and padding 10 the line sits 3 * 50 - 20 = 130 from the table's left,
+            ' which equals 10 + 2 * 50 + 20.
+            Dim horizontalPosition As Single = _internalLocation.X + _maxLayouts.LeftCount * _cellStepWidth - _cellWidth / 2.0F + _ringNameHeaderColumns * (HorizontalCellPadding + _ringNameHeaderWidth)
+            GraphicsExtensions.DrawSafeLine(g, referenceLinePen, horizontalPosition, _internalLocation.Y, horizontalPosition, _internalLocation.Y + _tableHeight)
+        End Using
     End Sub
 #End Region
 
@@ -1759,7 +1771,9 @@ Partial Public Class BlastTimingItem
     Public Overrides Sub Draw(g As Graphics)
         ' Any message set by populate replaces the whole table with a 14-point error drawing.
         If Not String.Equals(_errorMessage, String.Empty) Then
-            ReportExtensions.DrawErrorWithMessage(Me, _errorMessage, New System.Drawing.Font(Font.FontFamily, 14.0F, Font.Style), g)
+            Using errorFont As New System.Drawing.Font(Font.FontFamily, 14.0F, Font.Style)
+                ReportExtensions.DrawErrorWithMessage(Me, _errorMessage, errorFont, g)
+            End Using
             Return
         End If
         MyBase.Draw(g)
