@@ -65,7 +65,7 @@ Public Class BlockModelEvaluateRingsController
                 Return
             End If
             _blockModelLoaded = value
-            Me.OnPropertyChanged(UI_Strings.str_BlockModelPath)
+            Me.OnPropertyChanged(PI_BLOCKMODELLOADED)
             Me.OnPropertyChanged(NameOf(UACButtonEnabled))
         End Set
     End Property
