@@ -353,7 +353,7 @@ Namespace BlockModelEvaluation
 			Logger.Debug("Starting evaluator...")
 
 			Try
-				Dim proc = StartBlockModelEvaluation(args.Item1, args.Item2, args.Item3)
+				Using proc = StartBlockModelEvaluation(args.Item1, args.Item2, args.Item3)
 
 				' wait for the process to be done
 				While Not proc.HasExited()
@@ -366,6 +366,7 @@ Namespace BlockModelEvaluation
 					End If
 					System.Threading.Thread.Sleep(100)
 				End While
+				End Using
 
 				Dim results_file = IO.Path.Combine(EvaluationFolder, "ResultsSummary.csv")
 				If (IO.File.Exists(results_file)) Then
