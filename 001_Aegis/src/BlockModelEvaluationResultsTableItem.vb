@@ -44,8 +44,8 @@ Public Class BlockModelEvaluationResultsTableItem
             Dim roundHt = New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.RoundToNearest, 0.001)
             Dim roundAt = New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.RoundToNearest, 0.00001)
             Dim lengthConverter = New UUBase.Common.Math.Units.LengthConverter(UUBase.Common.Math.Units.Length.Unit.Meter, UUBase.Common.Math.Units.Length.Unit.FeetAndInches)
-            Dim tonConverter = New UUBase.Common.Math.Units.WeightConverter(UUBase.Common.Math.Units.Weight.unit.Ton, UUBase.Common.Math.Units.Weight.unit.tonn)
-            Dim volConverter = New UUBase.Common.Math.Units.VolumeConverter(UUBase.Common.Math.Units.Volume.Unit.CubicYard, UUBase.Common.Math.Units.Volume.Unit.Meter3)
+            Dim tonConverter = New UUBase.Common.Math.Units.WeightConverter(UUBase.Common.Math.Units.Weight.unit.tonn, UUBase.Common.Math.Units.Weight.unit.Ton)
+            Dim volConverter = New UUBase.Common.Math.Units.VolumeConverter(UUBase.Common.Math.Units.Volume.Unit.Meter3, UUBase.Common.Math.Units.Volume.Unit.CubicYard)
             Dim dConverter = New UUBase.Common.Math.Units.DensityConverter(UUBase.Common.Math.Units.Density.unit.Kg_m3, UUBase.Common.Math.Units.Density.unit.Ton_yd3)
             ' In metric projects the ring's values are shown unchanged. Otherwise each value
             ' passes through its converter.
@@ -55,13 +55,13 @@ Public Class BlockModelEvaluationResultsTableItem
             ' The header row carries an empty second cell so every row has two columns.
             allText.Add(New String() {UI_Strings.str_Block_Model_Evaluation_Results, String.Empty})
             value = If(isMetric, _ring.GetEvaluationVolume(), volConverter.ConvertFromBase(_ring.GetEvaluationVolume()))
-            labelText = String.Format("EvaluationTable.LabelAndUnit", UI_Strings.str_Volume, If(isMetric, UI_Strings.String2979, UI_Strings.str_ft))
+            labelText = String.Format("{0} ({1})", UI_Strings.str_Volume, If(isMetric, UI_Strings.String2979, UI_Strings.str_ft))
             allText.Add(New String() {labelText, roundPt.RoundToString(value)})
             value = If(isMetric, _ring.GetEvaluationTonnage(), tonConverter.ConvertFromBase(_ring.GetEvaluationTonnage()))
-            labelText = String.Format("EvaluationTable.LabelAndUnit", UI_Strings.str_Tonnage, If(isMetric, UI_Strings.String3796, UI_Strings.str_ton1))
+            labelText = String.Format("{0} ({1})", UI_Strings.str_Tonnage, If(isMetric, UI_Strings.String3796, UI_Strings.str_ton1))
             allText.Add(New String() {labelText, roundPt.RoundToString(value)})
             value = If(isMetric, _ring.GetEvaluationDensity(), dConverter.ConvertFromBase(_ring.GetEvaluationDensity()))
-            labelText = String.Format("EvaluationTable.LabelAndUnit", UI_Strings.str_Density, If(isMetric, UI_Strings.str_cc, UI_Strings.str_SG))
+            labelText = String.Format("{0} ({1})", UI_Strings.str_Density, If(isMetric, UI_Strings.str_cc, UI_Strings.str_SG))
             allText.Add(New String() {labelText, roundHt.RoundToString(value)})
 
             Dim meshResultList = _ring.GetAllMeshResults()
@@ -81,7 +81,7 @@ Public Class BlockModelEvaluationResultsTableItem
                             Dim attributeLabel As String
 
                             If hasMultipleMeshes Then
-                                attributeLabel = String.Format("EvaluationTable.LabelAndField", result.Name, sAttributeName)
+                                attributeLabel = String.Format("{0}: {1}", result.Name, sAttributeName)
                             Else
                                 attributeLabel = sAttributeName
                             End If
