@@ -79,10 +79,11 @@ Public Class BlockModelProperties2
 
     Private Sub PopulateFieldCombo()
         Dim defs As New List(Of String)(m_BlockModel.ValueDescriptions)
+        Dim i As Integer = 0
         For Each s As String In defs
-            ' IndexOf returns the first match, so duplicate descriptions all carry the index of
-            ' their first occurrence.
-            Dim n As Integer = defs.IndexOf(s)
+            ' The position is counted, so duplicate descriptions each carry their own index.
+            Dim n As Integer = i
+            i += 1
             Dim b As New DevComponents.DotNetBar.ButtonItem(s, s)
             b.Tag = n
             cbo_field.Items.Add(b)
