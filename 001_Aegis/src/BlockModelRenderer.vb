@@ -134,8 +134,9 @@ Public Class BlockModelRenderer
                                 Dim u2 = inset * VectorF.FromDifferenceOf([next], this).Norm().Perp()
 
                                 ' If the two adjacent edges are parallel, for example with three
-                                ' collinear vertices, this vertex becomes NaN.
+                                ' collinear vertices, the vertex is shifted along the first edge's perpendicular.
                                 retPoints(p) = GetLineIntersection(last + u1, this + u1, this + u2, [next] + u2)
+                                If Single.IsNaN(retPoints(p).X) OrElse Single.IsNaN(retPoints(p).Y) Then retPoints(p) = this + u1
                             Next
 
                             points = retPoints
