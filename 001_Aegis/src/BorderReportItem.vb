@@ -400,7 +400,7 @@ Public MustInherit Class BorderReportItem
     ''' edges are kept.
     ''' </summary>
     Public Sub DrawToImageFile(ByVal file_name As String, ByVal file_format As Imaging.ImageFormat, Optional ByVal allow_transparent As Boolean = True)
-        Dim output_bitmap As New Bitmap(Size.Width + 1, Size.Height + 1)
+        Using output_bitmap As New Bitmap(Size.Width + 1, Size.Height + 1)
         Using g As Graphics = Graphics.FromImage(output_bitmap)
             ' JPEG stores no alpha, so the background is filled white whenever transparency is
             ' refused or JPEG is the format.
@@ -416,6 +416,7 @@ Public MustInherit Class BorderReportItem
         End Using
 
         output_bitmap.Save(file_name, file_format)
+        End Using
     End Sub
 
     Protected Overridable Sub OnPropertyChanged(ByVal propertyName As String)
