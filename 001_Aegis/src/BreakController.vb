@@ -487,10 +487,11 @@ Public Class BreakController
     ''' diameter, overlaps and the variation index are left unchanged.
     ''' </summary>
     Public Sub Clear()
-        _chargeDiameter = Double.NaN
+        _chargeDiameter = _holeDiameter
 
         _selectedExplosive = Nothing
         _databaseRock = Nothing
+        _currentRock = Nothing
         _customStaticTensileStrength = Double.NaN
 
         _comments = String.Empty
