@@ -72,6 +72,7 @@ Partial Public Class BreakStepControl
         ' therefore belong to model variations 2 and 3, so a combo position is not a variation
         ' index past position 1.
         Call cbo_strength_values.Initialize({Controller.GetBreakModelVariationName(0), Controller.GetBreakModelVariationName(1), My.Resources.UI_Strings.str_Mean, Controller.GetBreakModelVariationName(2), Controller.GetBreakModelVariationName(3)}, Controller.SelectedBreakModelVariationIndex, True)
+        RemoveHandler cbo_strength_values.SelectedFitValueChanged, AddressOf OnCalculateNewBreakingValuesWithNewSelectedStrengthValues
         AddHandler cbo_strength_values.SelectedFitValueChanged, AddressOf OnCalculateNewBreakingValuesWithNewSelectedStrengthValues
 
         CircleOverlapFigure1.LengthTargetUnit = If(DisplayBaseUnits, 1, 3)
