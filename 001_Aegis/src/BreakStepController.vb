@@ -163,11 +163,15 @@ Partial Public Class BreakStepController
     ''' refreshes everything.
     ''' </summary>
     Public Sub Clear()
-        _chargeDiameter = Double.NaN
+        _chargeDiameter = _holeDiameter
 
         _selectedExplosive = Nothing
         _databaseRock = Nothing
         _customStaticTensileStrength = Double.NaN
+        _currentRock = GetCurrentRock()
+        CurrentRockProperties.Update(_currentRock)
+        ExplosiveProperties.Update(_selectedExplosive)
+        ExplosiveProperties.Update(GetLoadedExplosive())
 
         _comments = String.Empty
         StrengthVariationController.Clear()
