@@ -21,7 +21,7 @@ Public Class BreakTonnagesBarChart
         If DisplayBaseUnits Then
             r = a
         Else
-            r = New WeightConverter(Weight.unit.ton, Weight.unit.tonne).ConvertFromBase(a)
+            r = New WeightConverter(Weight.unit.tonne, Weight.unit.ton).ConvertFromBase(a)
         End If
         Return r
     End Function
@@ -188,6 +188,7 @@ Public Class BreakTonnagesBarChart
             Dim item = menu.Items.Add(My.Resources.UI_Strings.str_Copy_Table)
             item.Tag = 1
             AddHandler item.Click, AddressOf copyclick
+            AddHandler menu.Closed, Sub() BeginInvoke(New MethodInvoker(AddressOf menu.Dispose))
             menu.Show(ChartControl1, e.Location)
         End If
     End Sub
