@@ -194,9 +194,9 @@ Public Class BreakWorkbook
                 _removedControllers.Remove(controller)
             End If
 
-            ' This writes the field, so no DirtyChanged or PropertyChanged is raised for an
-            ' added controller.
-            _isDirty = True
+            ' This sets the property, so DirtyChanged and PropertyChanged are raised for an
+            ' added controller when the workbook was clean.
+            isDirty = True
 
             ' Removing before adding keeps a single subscription when the same controller is
             ' added again, such as when it is restored from the removed list.
