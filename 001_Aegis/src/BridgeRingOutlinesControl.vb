@@ -4,7 +4,7 @@ Imports CalteNor
 Public Class BridgeRingOutlinesControl
     Inherits BaseGlobalDisplayUnitsControl
 
-    Private m_showGroupName As Boolean
+    Private m_showGroupName As Boolean = True
 
     Public Sub Initialize(controller As BridgeRingOutlinesController, global_settings As GlobalSettings)
 
