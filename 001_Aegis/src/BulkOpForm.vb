@@ -134,7 +134,8 @@ Public Class BulkOpForm
             For Each oldState In Me._oldstates
 
                 ' The snapshot does not store its ring set, so the set is reached through its
-                ' first ring. This needs each dictionary to hold at least one ring.
+                ' first ring. An empty snapshot has no ring to restore and is skipped.
+                If oldState.Count = 0 Then Continue For
                 Dim ring = oldState.Keys.First
                 RingsetCaching.LoadRingEntities(ring.RingSet.RingEntities.ToList, oldState)
             Next
@@ -260,7 +261,7 @@ Public Class BulkOpForm
                 Me._parameterUI = Nothing
                 Me._op = New DeleteMultipleRingObjects(ConvertBulkOperationsToDeleteTragetObject(selectedOperation), Me._Scenario)
             Case BulkOperation.Delete
-                NotificationLabel1.Message += My.Resources.UI_Strings.str_This_operation_only_affects_Holes
+                NotificationLabel1.Message = Me._message & My.Resources.UI_Strings.str_This_operation_only_affects_Holes
                 'show nothing
                 Me._parameterUI = Nothing
                 Me._op = New DeleteMultipleRingObjects(ConvertBulkOperationsToDeleteTragetObject(selectedOperation), Me._Scenario)
