@@ -203,7 +203,7 @@ Public Class BulkOperationsApplyPrimingRulesForm
     Private Function ApplyPrimingRules(removedBlasts As List(Of Blast),
                                                      removedRules As List(Of Comparison)) As DialogResult
 
-        ' Apply is re-enabled here only when the update command reports an error.
+        ' Apply is re-enabled here only when the update command cannot run or reports an error.
         btn_apply.Enabled = False
 
         Dim sucessfullyExecutedCommands As New Stack(Of IUndoableCommand)
@@ -228,9 +228,10 @@ Public Class BulkOperationsApplyPrimingRulesForm
 
                 sucessfullyExecutedCommands.Push(deleteBlast)
             Else
-                ' Failing to delete the locked blasts aborts the whole operation with an
-                ' exception.
-                Throw New InvalidOperationException("Signature should be changed" & deleteBlast.GetErrorCode().ToString())
+                ' Failing to delete the locked blasts undoes the rule deletion and aborts the
+                ' whole operation.
+                UndoApplyePrimingRules(sucessfullyExecutedCommands)
+                Return DialogResult.Cancel
             End If
         End If
 
@@ -241,12 +242,15 @@ Public Class BulkOperationsApplyPrimingRulesForm
 
 
         If Not updatePrimingRules.CanExecute() Then
+            UndoApplyePrimingRules(sucessfullyExecutedCommands)
+            btn_apply.Enabled = True
             Return DialogResult.Cancel
         Else
             Dim formatter = New BulkPrimingRulesCommandErrorMessageFormatter
 
             ' Only Cancel stops here, and OK from the rule prompt proceeds.
             If ValidatePrimingRulesForBulkOperation() = System.Windows.Forms.DialogResult.Cancel Then
+                UndoApplyePrimingRules(sucessfullyExecutedCommands)
                 Return System.Windows.Forms.DialogResult.Cancel
             End If
 
