@@ -104,16 +104,16 @@ Public Class BulkSplitCharges
                 re.RingSet.PrimingModule.PrimeCharges(New Charge() {lastButOneChargeAdded, newLastCharge}, re.PrimingParameters)
                 newCharge.Add(lastButOneChargeAdded)
 
-                ' The lower remainder is kept as a result only after the last distance. Otherwise
-                ' it becomes the next piece to split.
-                If index = strlength.Count - 1 Then
-                    newCharge.Add(newLastCharge)
-                Else
-                    lastChargeAdded = newLastCharge
-                End If
+                ' The lower remainder becomes the next piece to split. The last remainder is kept
+                ' as a result after the loop.
+                lastChargeAdded = newLastCharge
 
             End If
         Next
+
+        If lastChargeAdded IsNot originalCharge Then
+            newCharge.Add(lastChargeAdded)
+        End If
 
         If newCharge.Count > 0 Then
             ' The original charge is replaced by its pieces, then the list is re-sorted by
