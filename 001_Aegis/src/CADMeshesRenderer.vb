@@ -27,7 +27,7 @@ Public Class CADMeshesRenderer
                 _CADMeshes = value
 
                 ' The screen element gets a copied list, not the collection itself. Meshes added
-                ' or removed later do not reach it through this class.
+                ' or removed later reach it through OnMeshesChanged.
                 MeshHullScreenElement.Meshes = value.ToList
 
                 If _CADMeshes IsNot Nothing Then
@@ -79,12 +79,14 @@ Public Class CADMeshesRenderer
 
     Private _items_hull As SceneItemCollection
     Private _items_no_hull As SceneItemCollection
+    Private _overlays As New Dictionary(Of CADMesh, MeshHullOverlay)
 
     Protected Overrides Sub SetupItems()
         Items.Clear()
 
         _items_no_hull = New SceneItemCollection
         _items_hull = New SceneItemCollection
+        _overlays.Clear()
 
         For Each cADMesh As UU_CAD.CADMesh In CADMeshes
 
@@ -102,6 +104,7 @@ Public Class CADMeshesRenderer
             ' All overlays share one screen element.
             meshOverlay.ScreenElement = MeshHullScreenElement
             _items_hull.Add(meshOverlay)
+            _overlays(cADMesh) = meshOverlay
 
         Next
         Items.AddRange(If(ShowHull, _items_hull, _items_no_hull))
@@ -109,6 +112,11 @@ Public Class CADMeshesRenderer
 
 
     Private Sub OnMeshesChanged(sender As Object, e As NotifyCollectionChangedEventArgs)
+
+        ' The overlays find their hulls by mesh, so the screen element follows the collection.
+        MeshHullScreenElement.Meshes = _CADMeshes.ToList
+        ' Before SetupItems has run there are no cached collections; it reads the meshes itself.
+        If _items_hull Is Nothing Then Exit Sub
 
         If e.NewItems IsNot Nothing AndAlso e.NewItems.Count > 0 Then
             For Each obj In e.NewItems
@@ -118,7 +126,18 @@ Public Class CADMeshesRenderer
                     Dim meshSlice As New MeshSlice(cADMesh)
                     meshSlice.DisplayStyle.OutlineColor = cADMesh.Color
                     meshSlice.Show = cADMesh.Visible
+                    _items_no_hull.Add(meshSlice)
+                    _items_hull.Add(meshSlice)
+
+                    Dim meshOverlay As New MeshHullOverlay(cADMesh)
+                    meshOverlay.DisplayStyle.OutlineColor = cADMesh.Color
+                    meshOverlay.Show = cADMesh.Visible
+                    meshOverlay.ScreenElement = MeshHullScreenElement
+                    _items_hull.Add(meshOverlay)
+                    _overlays(cADMesh) = meshOverlay
+
                     Items.Add(meshSlice)
+                    If ShowHull Then Items.Add(meshOverlay)
 
                 End If
             Next
@@ -140,6 +159,18 @@ Public Class CADMeshesRenderer
 
             For Each mesh As MeshSlice In dereferencedItems
                 Items.Remove(mesh)
+                _items_no_hull.Remove(mesh)
+                _items_hull.Remove(mesh)
+            Next
+
+            For Each item In e.OldItems
+                Dim overlay As MeshHullOverlay = Nothing
+                Dim oldMesh As CADMesh = TryCast(item, CADMesh)
+                If oldMesh IsNot Nothing AndAlso _overlays.TryGetValue(oldMesh, overlay) Then
+                    Items.Remove(overlay)
+                    _items_hull.Remove(overlay)
+                    _overlays.Remove(oldMesh)
+                End If
             Next
         End If
     End Sub
@@ -158,6 +189,11 @@ Public Class CADMeshesRenderer
                 End If
             End If
         Next
+
+        Dim elementOverlay As MeshHullOverlay = Nothing
+        If _overlays.TryGetValue(e.Element, elementOverlay) Then
+            elementOverlay.Show = e.Element.Visible
+        End If
 
         ' One invalidation follows all updates, even when no slice matched.
         OnSceneItemInvalidated()
