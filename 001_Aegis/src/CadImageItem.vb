@@ -28,11 +28,12 @@ Public Class CadImageItem
 
     Public Overrides Sub Draw(g As Graphics)
         If _image Is Nothing Then
-            Dim sf = New StringFormat
-            sf.Alignment = StringAlignment.Center
-            sf.LineAlignment = StringAlignment.Center
+            Using sf = New StringFormat, fnt = New Font(FontFamily.GenericMonospace, 10)
+                sf.Alignment = StringAlignment.Center
+                sf.LineAlignment = StringAlignment.Center
 
-            g.DrawString(My.Resources.UI_Strings.str_Double_click_to_add_screen_capture, New Font(FontFamily.GenericMonospace, 10), Brushes.Black, New RectangleF(_location, _size), sf)
+                g.DrawString(My.Resources.UI_Strings.str_Double_click_to_add_screen_capture, fnt, Brushes.Black, New RectangleF(_location, _size), sf)
+            End Using
 
             DrawBorder(g)
             ' Returning here skips the base drawing, so an empty item shows only the centred hint
