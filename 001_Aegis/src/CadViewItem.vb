@@ -464,7 +464,7 @@ PropertyChanged:
       End If
       ' When the item has no parameters yet, it takes a Clone of the project's, or else a new
       ' default set, so a slice always has parameters once toggled.
-      If _blockModelDisplayParameters Is Nothing And _project.BlockModelDisplayParameters IsNot Nothing Then BlockModelDisplayParameters = _project.BlockModelDisplayParameters.Clone()
+      If _blockModelDisplayParameters Is Nothing AndAlso _project IsNot Nothing AndAlso _project.BlockModelDisplayParameters IsNot Nothing Then BlockModelDisplayParameters = _project.BlockModelDisplayParameters.Clone()
       If _blockModelDisplayParameters Is Nothing Then BlockModelDisplayParameters = New UUBase.Common.Core.BlockModelDisplayParameters()
       If _section2d IsNot Nothing Then _section2d.BlockModelDisplayParameters = _blockModelDisplayParameters
 
