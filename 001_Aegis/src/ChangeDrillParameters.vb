@@ -147,6 +147,7 @@ Public Class ChangeDrillParameters
 		If parametersChanged Then
 			windowClosed = True
 			e.Cancel = True
+			Return
 		End If
 		If parametersOK Then
 			If applyNeeded Then
@@ -423,7 +424,9 @@ Public Class ChangeDrillParameters
 	End Sub
 
 	Private Sub CopyMe()
-		Clipboard.SetDataObject(ScreenCapture.Capture(Me), True)
+		Using bmp = ScreenCapture.Capture(Me)
+			Clipboard.SetDataObject(bmp, True)
+		End Using
 	End Sub
 
 #End Region
