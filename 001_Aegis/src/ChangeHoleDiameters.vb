@@ -31,6 +31,7 @@ Public Class ChangeHoleDiameters
 
                 ' Example: a diameter of 102 gives a radius of 0.051.
                 h.Radius = nd / 2000.0
+                numholesupdated += 1
 
                 'Now run through each charge on hole
                 For Each c As Charge In h.Charges
