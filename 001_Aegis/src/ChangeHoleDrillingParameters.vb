@@ -17,6 +17,8 @@ Public Class ChangeHoleDrillingParameters
     ''' Only the OK button sets this, so closing by Abort or the title bar counts as cancel.
     ''' </summary>
     Private _okClicked As Boolean
+    Private _loadingDiameters As Boolean
+    Private _chargeRadii As List(Of Double)
 
     ''' <summary>
     ''' The drilling parameters of the active hole of the active ring set's selected ring: extend to breakthrough,
@@ -64,8 +66,8 @@ Public Class ChangeHoleDrillingParameters
                 _ExtendHoleToBreakthrough = value
                 ' The backing field is updated before the check, and the hole is redrilled only
                 ' when the user accepts any blast deletion.
-                If Not BlastDeletionDeclined() AndAlso
-                    _dp IsNot Nothing AndAlso _dp.DrillingParameters IsNot Nothing Then
+                If _dp IsNot Nothing AndAlso _dp.DrillingParameters IsNot Nothing AndAlso
+                    Not BlastDeletionDeclined() Then
 
                     _dp.DrillingParameters.ExtendToBreakthrough = _ExtendHoleToBreakthrough
                     ' Redrilling here shows the change at once; cancelling undoes it in the
@@ -87,8 +89,8 @@ Public Class ChangeHoleDrillingParameters
             If _IgnoreContacts <> value Then
 
                 _IgnoreContacts = value
-                If Not BlastDeletionDeclined() AndAlso
-                    _dp IsNot Nothing AndAlso _dp.DrillingParameters IsNot Nothing Then
+                If _dp IsNot Nothing AndAlso _dp.DrillingParameters IsNot Nothing AndAlso
+                    Not BlastDeletionDeclined() Then
 
                     _dp.DrillingParameters.IgnoreContacts = _IgnoreContacts
 
@@ -112,8 +114,8 @@ Public Class ChangeHoleDrillingParameters
             If Math.Abs(value - _OffsetToContact) >= 0.0001 Then
 
                 _OffsetToContact = value
-                If Not BlastDeletionDeclined() AndAlso
-                    _dp IsNot Nothing AndAlso _dp.DrillingParameters IsNot Nothing Then
+                If _dp IsNot Nothing AndAlso _dp.DrillingParameters IsNot Nothing AndAlso
+                    Not BlastDeletionDeclined() Then
 
                     _dp.DrillingParameters.OffsetToContact = _OffsetToContact
                     Me._ringEntityViewModel.ReDrillSelectedHole()
@@ -135,8 +137,8 @@ Public Class ChangeHoleDrillingParameters
             If Math.Abs(value - _MaxHoleLength) >= 0.001 Then
 
                 _MaxHoleLength = value
-                If Not BlastDeletionDeclined() Then
-                    If _dp IsNot Nothing AndAlso _dp.DrillingParameters IsNot Nothing Then
+                If _dp IsNot Nothing AndAlso _dp.DrillingParameters IsNot Nothing Then
+                    If Not BlastDeletionDeclined() Then
                         _dp.DrillingParameters.MaxHoleLength = _MaxHoleLength
                         Me._ringEntityViewModel.ReDrillSelectedHole()
                     End If
@@ -171,6 +173,13 @@ Public Class ChangeHoleDrillingParameters
             ' The radius is restored too, because a diameter change writes straight to the hole
             ' rather than to its drilling parameters.
             _dp.Radius = _Radius
+            If _chargeRadii IsNot Nothing Then
+                Dim i As Integer = 0
+                For Each charge In _dp.Charges
+                    If i < _chargeRadii.Count Then charge.Radius = _chargeRadii(i)
+                    i += 1
+                Next
+            End If
 
             Me._ringEntityViewModel.ReDrillSelectedHole()
         End If
@@ -206,7 +215,8 @@ Public Class ChangeHoleDrillingParameters
         ' Tag holds the diameter in millimetres, even when the item text is shown in inches.
         holeDiameterMM = CDbl(TryCast(Me.CmbHoleDiameter.SelectedItem, DevComponents.DotNetBar.ButtonItem).Tag)
 
-        If _dp IsNot Nothing Then
+        If _dp IsNot Nothing AndAlso Not _loadingDiameters Then
+            If _chargeRadii Is Nothing Then _chargeRadii = (From c In _dp.Charges Select CDbl(c.Radius)).ToList()
             ' Millimetre diameter to metre radius: 102 mm / 2000 = 0.051 m.
             _dp.Radius = holeDiameterMM / 2000 'Radius is in metres!
 
@@ -291,9 +301,11 @@ Public Class ChangeHoleDrillingParameters
                         ' Hole radius in metres is compared with half the item's diameter within
                         ' 0.001 m, for example 0.051 matches 102 mm.
                         If Math.Abs(_dp.Radius - dp.HoleDiameter / 2000) < 0.001 Then
-                            ' Setting SelectedIndex raises SelectedValueChanged, which writes the
-                            ' radius back to the hole and its charges.
+                            ' Setting SelectedIndex raises SelectedValueChanged; the loading flag
+                            ' keeps it from writing the radius back to the hole and its charges.
+                            _loadingDiameters = True
                             Me.CmbHoleDiameter.SelectedIndex = Me.CmbHoleDiameter.Items.IndexOf(mi)
+                            _loadingDiameters = False
                         End If
                     End If
                 Next
