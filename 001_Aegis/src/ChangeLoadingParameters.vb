@@ -109,6 +109,7 @@ Public Class ChangeLoadingParameters
         If _isApplying Then
             _wasClosed = True
             e.Cancel = True
+            Return
         End If
 
         If _applyPerformed Then
@@ -295,7 +296,9 @@ Public Class ChangeLoadingParameters
     End Sub
 
     Private Sub CopyToClipboard()
-        System.Windows.Forms.Clipboard.SetDataObject(ScreenCapture.Capture(Me), True)
+        Using bmp = ScreenCapture.Capture(Me)
+            System.Windows.Forms.Clipboard.SetDataObject(bmp, True)
+        End Using
     End Sub
 #End Region
 
