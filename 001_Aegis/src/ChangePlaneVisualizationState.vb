@@ -101,6 +101,7 @@ Public Class ChangePlaneVisualizationState
         newPlane.UpdateModified()
         finishState()
 
+        Plane = newPlane
         Return Plane
     End Function
 End Class
