@@ -198,11 +198,11 @@ Public Class ChangePrimingParameters1
                                                                             logger.Debug("thread: {tid} ring.id: {id}", tid, ring.Id)
 
                                                                             Try
-                                                                                logger.Debug("thread: {tid} ring: {ring} - entered try catch", y)
+                                                                                logger.Debug("thread: {tid} ring: {ring} - entered try catch", tid, y)
 
                                                                                 IndeterminatePrimingParametersControl1.ApplyChanges(ring.PrimingParameters)
 
-                                                                                logger.Debug("thread: {tid} ring: {ring} - Not IsCancellationRequested", y)
+                                                                                logger.Debug("thread: {tid} ring: {ring} - Not IsCancellationRequested", tid, y)
 
                                                                                 ring.RingSet.RePrime(ring, False)
                                                                             Catch violateEx As ViolatePrimingException
@@ -215,6 +215,9 @@ Public Class ChangePrimingParameters1
                                                                         End Sub)
             logger.Debug("exiting RePrime rings")
         Catch opCancelEx As OperationCanceledException
+            Return False
+        Catch aggEx As AggregateException
+            logger.Error(aggEx, "RePrime rings failed")
             Return False
         End Try
 
@@ -499,7 +502,9 @@ Public Class ChangePrimingParameters1
 
     Private Sub CopyForm2Clipboard()
         ' Passing True keeps the capture on the clipboard after the application exits.
-        Clipboard.SetDataObject(Global.Aegis.Common.ScreenCapture.Capture(Me), True)
+        Using bmp = Global.Aegis.Common.ScreenCapture.Capture(Me)
+            Clipboard.SetDataObject(bmp, True)
+        End Using
     End Sub
 
     Private Sub ChangePrimingParameters_HelpButtonClicked(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
