@@ -13,8 +13,8 @@ Public Class MergeBlastsCommand
     Dim m_scenario As Scenario
     Dim m_blast As Blast
     ''' <summary>
-    ''' Maps each secondary blast to its Index, read at construction. Undo uses that value as
-    ''' the position at which to reinsert the blast.
+    ''' Maps each secondary blast to its position in the scenario's blast list, read at backup.
+    ''' Undo uses that value as the position at which to reinsert the blast.
     ''' </summary>
     Dim m_secondaryBlasts As New Dictionary(Of Blast, Integer)
     Dim m_allChargesOfSecondaries As List(Of Charge)
@@ -49,6 +49,10 @@ Public Class MergeBlastsCommand
         _backup = New ScenarioBlastsBackup(m_scenario)
 
         m_allChargesOfSecondaries = New List(Of Charge)
+
+        For Each b In m_secondaryBlasts.Keys.ToList
+            m_secondaryBlasts(b) = m_scenario.Blasts.IndexOf(b)
+        Next
 
         ' Every charge of the secondary blasts will be added to the cache list
         m_scenario.UpdateBlastsChargeList()
@@ -91,10 +95,10 @@ Public Class MergeBlastsCommand
 
     Protected Overrides Sub InternalUndo(Optional token As System.Threading.CancellationToken = Nothing)
 
-        For Each pair In m_secondaryBlasts
-            ' Each blast goes back at its stored Index, in the order the secondaries were
-            ' given. When those values are ascending list positions, the original order comes
-            ' back. For example, removing B at 1 and D at 3 from [A,B,C,D] leaves [A,C].
+        For Each pair In m_secondaryBlasts.OrderBy(Function(p) p.Value)
+            ' Each blast goes back at its stored position, in ascending order of those
+            ' positions, so the original order comes back. For example, removing B at 1 and
+            ' D at 3 from [A,B,C,D] leaves [A,C].
             ' Inserting B at 1 and then D at 3 gives [A,B,C,D] again.
             m_scenario.Blasts.Insert(pair.Value, pair.Key)
         Next
@@ -176,7 +180,7 @@ Public Class MergeBlastsCommand
             ' A secondary that is still in the scenario blocks undo, because reinserting it
             ' would duplicate it.
             If m_scenario?.Blasts.Contains(b) Then
-                errors.Add(ErrorCodes.BlastIsNotContainedInScenarioBlasts)
+                errors.Add(ErrorCodes.BlastIsAlreadyContainedInScenarioBlasts)
             End If
         Next
 
