@@ -148,6 +148,7 @@ Public Class ChangeSlotParameters
 
         bmp = ScreenCapture.Capture(Me)
         Clipboard.SetDataObject(bmp, True)
+        bmp.Dispose()
     End Sub
 
     Private Sub ChangeSlotParameters_HelpButtonClicked(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
