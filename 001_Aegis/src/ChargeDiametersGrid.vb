@@ -9,6 +9,7 @@ Partial Public Class ChargeDiametersGrid
     ''' Bound list; its ListChanged event re-runs the row and cell colouring.
     ''' </summary>
     Private _diameters As BindingList(Of ExplosiveChargeDiameter)
+    Private _handledDiameters As BindingList(Of ExplosiveChargeDiameter)
     Private _colDiameter As CalteNor.StromaSuperGrid.Columns.ColumnDouble
     Private _colVOD As CalteNor.StromaSuperGrid.Columns.ColumnDouble
     Private _buttonColumn As CalculateButtonColumn
@@ -151,6 +152,10 @@ Partial Public Class ChargeDiametersGrid
     ''' </summary>
     Private Sub ChargeDensitiesGrid_PrimaryGridDataBindingComplete(sender As Object, e As EventArgs) Handles Me.DataBindingComplete
         UpdateEnabledCells()
+        If _handledDiameters IsNot Nothing Then
+            RemoveHandler _handledDiameters.ListChanged, AddressOf _diameters_ListChanged
+        End If
+        _handledDiameters = _diameters
         AddHandler _diameters.ListChanged, AddressOf _diameters_ListChanged
     End Sub
 
