@@ -376,10 +376,12 @@ Partial Public Class CircleOverlapFigure
         diameter = (_actualHoleDiameter - TextHeight) * 2
         markerSize = 4
 
-        drawBlasthole(g, New SolidBrush(Color.FromArgb(20, Color.SpringGreen)),
-                      New SolidBrush(Color.FromArgb(15, Color.Black)),
-                      New Pen(Color.FromArgb(80, Color.Black)), x, y, diameter, markerSize,
-                      _actualBurden, _actualSpacing, strSpacing, strSpacingOverlap, strBurden, strBurdenOverlap)
+        Using brushB As New SolidBrush(Color.FromArgb(20, Color.SpringGreen)),
+              brushS As New SolidBrush(Color.FromArgb(15, Color.Black)),
+              pen As New Pen(Color.FromArgb(80, Color.Black))
+            drawBlasthole(g, brushB, brushS, pen, x, y, diameter, markerSize,
+                          _actualBurden, _actualSpacing, strSpacing, strSpacingOverlap, strBurden, strBurdenOverlap)
+        End Using
     End Sub
 
     ''' <summary>
@@ -399,8 +401,14 @@ Partial Public Class CircleOverlapFigure
 
         ' Using the diameter as both offsets makes neighbouring circles exactly tangent. With
         ' empty value strings drawLine skips the value text but still draws the axis label.
-        drawBlasthole(g, brushB, brushS, pen, x, y, diameter, markerSize, diameter, diameter,
-                      String.Empty, String.Empty, String.Empty, String.Empty)
+        Try
+            drawBlasthole(g, brushB, brushS, pen, x, y, diameter, markerSize, diameter, diameter,
+                          String.Empty, String.Empty, String.Empty, String.Empty)
+        Finally
+            brushS.Dispose()
+            brushB.Dispose()
+            pen.Dispose()
+        End Try
     End Sub
 
     Private Sub drawLine(g As Graphics, pen As Pen, alignment As GDIHelper.TextAlignmentOptions, position As Integer,
