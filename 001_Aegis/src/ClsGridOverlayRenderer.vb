@@ -239,14 +239,16 @@ Public Class GridOverlayRenderer
                                 .RoundTo = axisSettings.LabelRounding,
                                 .RoundingOption = Rounding.RoundingOptions.Round}
                             If axisSettings.ShowGridLabels Then
-                                GDIHelper.DrawTextAlongLine(g,
-                                            {text_top_left, New PointF(text_top_left.X + vTextLength.X, text_top_left.Y + vTextLength.Y)},
-                                            $"{axisSettings.LabelPrefix}{If(axisSettings.ApplyRounding, text_rounder.RoundToString(gl.Value), gl.Value.ToString())}{axisSettings.LabelSuffix}",
-                                            axisSettings.LabelTextStyle.TextFont,
-                                            axisSettings.TextOffsetFromLine,
-                                            axisSettings.TextAlignment,
-                                            New SolidBrush(axisSettings.LabelTextStyle.TextColor),
-                                            axisSettings.TextOffsetAlongLine)
+                                Using label_brush As New SolidBrush(axisSettings.LabelTextStyle.TextColor)
+                                    GDIHelper.DrawTextAlongLine(g,
+                                                {text_top_left, New PointF(text_top_left.X + vTextLength.X, text_top_left.Y + vTextLength.Y)},
+                                                $"{axisSettings.LabelPrefix}{If(axisSettings.ApplyRounding, text_rounder.RoundToString(gl.Value), gl.Value.ToString())}{axisSettings.LabelSuffix}",
+                                                axisSettings.LabelTextStyle.TextFont,
+                                                axisSettings.TextOffsetFromLine,
+                                                axisSettings.TextAlignment,
+                                                label_brush,
+                                                axisSettings.TextOffsetAlongLine)
+                                End Using
                             End If
                         End If
                         ' The line is drawn after its label, so it paints over any overlap.
