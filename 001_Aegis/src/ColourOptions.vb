@@ -28,6 +28,7 @@ Public Class ColourOptions
     Public Const PI_HOLECOLOR As String = "HoleColor"
 
     Private _HoleColor As Color
+    Private _updatingHoleColorControls As Boolean
     Public Const PI_HOLELINESTYLE As String = "HoleLineStyle"
 
     Private _HoleLineStyle As System.Drawing.Drawing2D.DashStyle
@@ -57,6 +58,7 @@ Public Class ColourOptions
             If _HoleScale = value Then Exit Property
             Dim e As New UUBase.Common.BindingList.CancelPropertyNotificationEventArgs(PI_HOLESCALE, _HoleScale, value)
             RaiseEvent PropertyChanging(Me, e)
+            If e.Cancel Then Exit Property
             Dim oldValue As Single = _HoleScale
             _HoleScale = value
             RaiseEvent PropertyChanged(Me, New UUBase.Common.BindingList.PropertyNotificationEventArgs(PI_HOLESCALE, oldValue, value, Nothing))
@@ -70,6 +72,7 @@ Public Class ColourOptions
             If _HoleColor = value Then Exit Property
             Dim e As New UUBase.Common.BindingList.CancelPropertyNotificationEventArgs(PI_HOLECOLOR, _HoleColor, value)
             RaiseEvent PropertyChanging(Me, e)
+            If e.Cancel Then Exit Property
 
             Dim oldValue As Color = _HoleColor
             Dim result As Color
@@ -83,12 +86,17 @@ Public Class ColourOptions
             If vTrans > OpacityInput.MaxValue Then vTrans = OpacityInput.MaxValue
             If vTrans < OpacityInput.MinValue Then vTrans = OpacityInput.MinValue
 
-            ' _HoleColor is stored before the controls are updated, so a call back into this
-            ' setter from their change handlers with the same colour stops at the equality check
-            ' above.
+            ' _HoleColor is stored before the controls are updated, and ChooseHoleColor does
+            ' nothing while they are updated, so their change handlers do not call back into this
+            ' setter.
             _HoleColor = value
-            HoleColorComboBox.SelectedColor = result
-            OpacityInput.Value = CInt(vTrans)
+            _updatingHoleColorControls = True
+            Try
+                HoleColorComboBox.SelectedColor = result
+                OpacityInput.Value = CInt(vTrans)
+            Finally
+                _updatingHoleColorControls = False
+            End Try
             RaiseEvent PropertyChanged(Me, New UUBase.Common.BindingList.PropertyNotificationEventArgs(PI_HOLECOLOR, oldValue, _HoleColor, Nothing))
         End Set
     End Property
@@ -101,6 +109,7 @@ Public Class ColourOptions
             If _HoleLineStyle = value Then Exit Property
             Dim e As New UUBase.Common.BindingList.CancelPropertyNotificationEventArgs(PI_HOLELINESTYLE, _HoleLineStyle, value)
             RaiseEvent PropertyChanging(Me, e)
+            If e.Cancel Then Exit Property
             Dim oldValue As System.Drawing.Drawing2D.DashStyle = _HoleLineStyle
             _HoleLineStyle = value
             RaiseEvent PropertyChanged(Me, New UUBase.Common.BindingList.PropertyNotificationEventArgs(PI_HOLELINESTYLE, oldValue, value, Nothing))
@@ -132,7 +141,7 @@ Public Class ColourOptions
         Dim baseValue As System.Drawing.Drawing2D.DashStyle
         ' NewValue is an Object, so it is converted through Integer to reach the enum.
         baseValue = CType(CInt(e.NewValue), System.Drawing.Drawing2D.DashStyle)
-        If Me.HoleLineStyleComboBox.SelectedDashStyle.Value = baseValue Then Exit Sub
+        If Me.HoleLineStyleComboBox.SelectedDashStyle.HasValue AndAlso Me.HoleLineStyleComboBox.SelectedDashStyle.Value = baseValue Then Exit Sub
         Me.HoleLineStyleComboBox.SelectedDashStyle = baseValue
     End Sub
 
@@ -140,6 +149,7 @@ Public Class ColourOptions
     Private Sub ChooseHoleColor()
         Dim result As Color
         Dim opacity As Integer
+        If _updatingHoleColorControls Then Exit Sub
         result = HoleColorComboBox.SelectedColor
         ' Integer division maps the percentage to alpha: 50 gives 127, 10 gives 25 and 100 gives
         ' 255.
