@@ -96,7 +96,7 @@ Public Class UpdateChargeCollarCommand
 
         If Me.Charges IsNot Nothing Then
             ' Two charges in the same hole are rejected as duplicates.
-            Dim _tempHoleCo = Me.Charges.Select(Function(c) c.Hole)
+            Dim _tempHoleCo = Me.Charges.Where(Function(c) c IsNot Nothing).Select(Function(c) c.Hole)
             Dim distinctHoles = _tempHoleCo.Distinct()
             If _tempHoleCo.Count() <> distinctHoles.Count() Then
                 _currentErrorList.Add(ErrorCodes.ChargeCommandDuplicateCharge)
@@ -105,13 +105,14 @@ Public Class UpdateChargeCollarCommand
             For Each _charge In Me.Charges
                 If _charge Is Nothing Then
                     _currentErrorList.Add(ErrorCodes.ChargeCommandChargeNull)
+                    Continue For
                 End If
 
                 If _charge.Hole Is Nothing Then
                     _currentErrorList.Add(ErrorCodes.ChargeCommandChargeHoleNotExist)
                 End If
 
-                If _charge.Hole IsNot Nothing AndAlso Not Me.RingEntity.Ring.Holes.Contains(_charge.Hole) Then
+                If _charge.Hole IsNot Nothing AndAlso Me.RingEntity?.Ring IsNot Nothing AndAlso Not Me.RingEntity.Ring.Holes.Contains(_charge.Hole) Then
                     _currentErrorList.Add(ErrorCodes.ChargeCommandChargeHolesDoNotSameRing)
                 End If
 
