@@ -128,7 +128,7 @@ Namespace Commands.Charges
                     errors.Add(ErrorCodes.CHARGE_HOLE_MISSING)
                 End If
 
-                If c.isInBlast Then
+                If c IsNot Nothing AndAlso c.isInBlast Then
                     errors.Add(ErrorCodes.CHARGES_IN_BLASTED_HOLES)
                 End If
 
