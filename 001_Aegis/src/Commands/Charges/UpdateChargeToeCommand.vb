@@ -92,7 +92,7 @@ Namespace Commands.Charges
 
                     If charge.Hole Is Nothing Then oErrors.Add(UUBase.AbstractUndoableCommand.ErrorCodes.ChargesHaveNoHole)
 
-                    If Not Me.RingEntity Is Nothing AndAlso Not charge.Hole Is Nothing Then
+                    If Not Me.RingEntity?.Ring Is Nothing AndAlso Not charge.Hole Is Nothing Then
                         If Not Me.RingEntity.Ring.Holes.Contains(charge.Hole) Then
                             oErrors.Add(UUBase.AbstractUndoableCommand.ErrorCodes.ChargesNotInRingEntity)
                         End If
