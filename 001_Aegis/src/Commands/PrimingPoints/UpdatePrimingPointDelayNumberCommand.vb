@@ -28,9 +28,9 @@ Public Class UpdatePrimingPointDelayNumberCommand
             ' With no delay number the prime time becomes NaN, which clears the timing.
             Dim newPrimeTime As Double = Double.NaN
             If _newDelayNumber.HasValue Then
-                ' The detonator's delay is converted from Time.unit.sub to milliseconds before it
-                ' is stored as the prime time.
-                newPrimeTime = Time.Convert(pp.Detonator.GetDelayFromDelayNumber(_newDelayNumber.Value), Time.unit.sub, Time.unit.ms)
+                ' The detonator's delay is in seconds, as the prime time is, so it is stored as
+                ' it is.
+                newPrimeTime = pp.Detonator.GetDelayFromDelayNumber(_newDelayNumber.Value)
             End If
             pp.PrimeTime = newPrimeTime
         Next
