@@ -119,7 +119,7 @@ Public Class UpdatePrimingPointPositionCommand
 
         If _primingPoints Is Nothing OrElse _primingPoints.Any(Function(pp) pp Is Nothing) Then
             Return Errors.NullPrimingPoint
-        ElseIf _ring Is Nothing Then
+        ElseIf _ring Is Nothing OrElse _ring.Ring Is Nothing Then
             Return Errors.NullRing
         ElseIf _primingPoints.Select(Function(pp) pp.Charge).Distinct.Count <> _primingPoints.Count Then
             Return Errors.PointsInTheSameCharge
