@@ -45,11 +45,11 @@ Namespace Commands.Project
         End Sub
 
         Public Sub Execute() Implements IUndoableCommand.Execute
+            saveTempCmps()
             ' An empty target leaves the project untouched.
             If targetCmps.Count() = 0 Then
                 Exit Sub
             End If
-            saveTempCmps()
             ' Copying first keeps the loop valid even if targetCmps is a live view over
             ' prj.Comparisons.
             Dim tmp As Comparison() = targetCmps.ToArray.Clone
