@@ -142,7 +142,7 @@ Namespace Commands.RingEntityList
         ''' at snapshot time. Only charges with saved points get any back.
         ''' </summary>
         Private Sub RestorePriming()
-            If Me.originalFunctionalPriming Is Nothing OrElse Me.originalFunctionalPriming.Count = 0 OrElse Me.originalRingEditStates Is Nothing Then
+            If Me.originalFunctionalPriming Is Nothing OrElse Me.originalRingEditStates Is Nothing Then
                 Return
             End If
             If Me.originalRingEditStates.Count = 0 Then
