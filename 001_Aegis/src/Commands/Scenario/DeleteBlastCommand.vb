@@ -45,7 +45,7 @@ Namespace Commands.Scenario
             prj = proj
             scenario = targetScenario
             ' Captured at construction, not at Execute. Undo restores this blast.
-            ActiveBlastInOldActiveScenario = targetScenario.ActiveBlast
+            ActiveBlastInOldActiveScenario = targetScenario?.ActiveBlast
             blastsToDelete = targetBlasts
         End Sub
 
@@ -53,7 +53,7 @@ Namespace Commands.Scenario
             ' Each Insert uses a pre-deletion index, so the original order returns when keys are
             ' visited lowest first. Deleting B(1) and D(3) from A..E leaves A,C,E. Inserting at 1
             ' and then 3 gives A..E.
-            For Each inputval In slotTDic.Keys
+            For Each inputval In slotTDic.Keys.OrderBy(Function(k) k).ToList()
                 Dim itm As Blast = slotTDic(inputval).Item1
                 Dim ts As List(Of t) = slotTDic(inputval).Item2
 
