@@ -29,10 +29,12 @@ Namespace Commands.Slots
         Public MustOverride Function GetErrorCode() As [Enum] Implements IUndoableCommand.GetErrorCode
 
         Public Overridable Sub Execute() Implements IUndoableCommand.Execute
-            ' RingEntity must not be Nothing; these reads come before the check below.
-            _cachedRingEntityState = RingEntity.EditState
-            _cachedRingSlotState = RingEntity.SlotWasManuallyChanged
-            _cachedRing = RingEntity.Ring
+            ' RingEntity may be Nothing; these reads are skipped then, so the check below is reached.
+            If RingEntity IsNot Nothing Then
+                _cachedRingEntityState = RingEntity.EditState
+                _cachedRingSlotState = RingEntity.SlotWasManuallyChanged
+                _cachedRing = RingEntity.Ring
+            End If
 
             ' A fresh list per Execute, so Redo replaces the old snapshot.
             _cachedHoles = New List(Of Hole)()
