@@ -88,7 +88,7 @@ Public Class ExceptionViewer
         Try
             File.WriteAllText(exceptionInfoFileNamePath, CurrentException.ToString, Encoding.UTF8)
         Catch ex As Exception
-            userCommentString = String.Format("{3}{4}{4}{4}{4}{4}{5}", userCommentString, Environment.NewLine, Environment.NewLine, Environment.NewLine, Environment.NewLine, Environment.NewLine, CurrentException.ToString)
+            userCommentString = String.Format("{0}{1}{2}{3}{4}{5}{6}", userCommentString, Environment.NewLine, Environment.NewLine, Environment.NewLine, Environment.NewLine, Environment.NewLine, CurrentException.ToString)
         End Try
 
         Dim userSettingsFileNamePath As String = ProjectConstants.LocalUserSettingsFile
