@@ -47,6 +47,7 @@ Namespace Common
                                           ' 1060 and text 300 wide, x is 400.
                                           Dim location = New PointF(Convert.ToSingle((rect.Width / 2) - sz.Width / 2.0F) + rect.X, Convert.ToSingle(rect.Y))
                                           e.Graphics.DrawString(str, font, Brushes.Black, location)
+                                          font.Dispose()
 
                                           'draw signature
 
@@ -62,6 +63,7 @@ Namespace Common
                                           Dim sz3 = e.Graphics.MeasureString(str2, f2)
                                           Dim location2 = New PointF(Convert.ToSingle(rect.X), Convert.ToSingle(rect.Size.Height + rect.Y) - sz3.Height)
                                           e.Graphics.DrawString(str2, f2, Brushes.Gray, location2)
+                                          f2.Dispose()
 
                                           ' The image area is the margin box minus the title
                                           ' height at the top and the footer height at the bottom.
@@ -89,6 +91,7 @@ Namespace Common
                                           offset.Y = imageRect.Y
                                           Dim rect3 As Rectangle = New Rectangle(offset, New Size(im.Width, im.Height))
                                           e.Graphics.DrawImage(im, rect3)
+                                          If im IsNot captured_image Then im.Dispose()
 
 
                                       End Sub
@@ -156,6 +159,7 @@ Namespace Common
                 ' naming the printer, and is not rethrown.
                 MessageBox.Show(String.Format(My.Resources.UI_Strings.str_There_was_an_issue_printing_to_Please, dlg.PrinterSettings.PrinterName))
             End Try
+            dlg.Dispose()
 
         End Sub
 
@@ -209,6 +213,8 @@ Namespace Common
                 End If
             Catch ex As Exception
                 MessageBox.Show(String.Format(My.Resources.UI_Strings.str_There_was_an_issue_printing_to_Please, dlg.PrinterSettings.PrinterName))
+            Finally
+                dlg.Dispose()
             End Try
 
         End Sub
@@ -249,9 +255,13 @@ Namespace Common
 
             Private Sub PrintClicked(ByVal sender As Object, ByVal e As EventArgs)
 
-                ' Document is declared as PrintDocument, so this always calls the PrintDocument
-                ' overload, even for a ReportPrintDocument.
-                DisplayPrintDialog(Me.Document)
+                ' Document is declared as PrintDocument, so a ReportPrintDocument is cast to reach
+                ' its own overload.
+                If TypeOf Me.Document Is ReportPrintDocument Then
+                    DisplayPrintDialog(CType(Me.Document, ReportPrintDocument))
+                Else
+                    DisplayPrintDialog(Me.Document)
+                End If
 
             End Sub
 
