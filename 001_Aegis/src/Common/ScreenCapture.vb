@@ -132,7 +132,7 @@ Public NotInheritable Class ScreenCapture
 
         ' Flushes pending paints so the copied screen pixels show the control's current state.
         f.Update()
-        point = f.PointToScreen(f.Location)
+        point = f.PointToScreen(Point.Empty)
 
         b = New System.Drawing.Bitmap(w, h, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
 
