@@ -441,11 +441,13 @@ Public Class ComparisonForm2
             ProgressBar1.Text = My.Resources.UI_Strings.str_Restarting
 
             ' The order is cancel, then pump messages, then Join. DoEvents lets callbacks the
-            ' worker already posted run, so the node fields they set are in place before
-            ' DeleteMeshes clears them.
+            ' worker already posted run; those of the cancelled run add no meshes or nodes.
             _cancelCompare.Cancel()
 
             Application.DoEvents()
+
+            ' A close requested meanwhile is finished by the worker, which waits on this thread.
+            If _takeHost Then Exit Sub
 
             If _compareThread IsNot Nothing Then
                 ' Blocks the UI thread until DoWork returns. DoWork only posts to the UI and never
@@ -688,7 +690,9 @@ Public Class ComparisonForm2
     End Sub
 
     Private Sub CopyFormToClipboard()
-        Clipboard.SetDataObject(Aegis.Common.ScreenCapture.Capture(Me), True)
+        Using bmp = Aegis.Common.ScreenCapture.Capture(Me)
+            Clipboard.SetDataObject(bmp, True)
+        End Using
     End Sub
 
     Protected Overrides Sub OnResizeBegin(e As EventArgs)
@@ -710,6 +714,7 @@ Public Class ComparisonForm2
     ''' </summary>
     Private Sub DoWork()
 
+        Dim cts = _cancelCompare
         Try
             ' The comparison is skipped when it reports being up to date.
             If Not _comparison.UpToDate Then
@@ -735,6 +740,7 @@ Public Class ComparisonForm2
                _comparison.RightMinusLeftGrid Is Nothing OrElse _comparison.IntersectionGrid Is Nothing OrElse _comparison.IntersectionOreGrid Is Nothing OrElse
                _comparison.IntersectionHostGrid Is Nothing OrElse _comparison.LeftMinusRightOreGrid Is Nothing OrElse _comparison.RightMinusLeftOreGrid Is Nothing OrElse
                _comparison.LeftMinusRightHostGrid Is Nothing OrElse _comparison.RightMinusLeftHostGrid Is Nothing Then
+                RemoveHandler _comparison.Progress, AddressOf _comparison_ComparisonProgress
                 AddHandler _comparison.Progress, AddressOf _comparison_ComparisonProgress
                 _comparison.Compare(_cancelCompare.Token)
             End If
@@ -745,6 +751,7 @@ Public Class ComparisonForm2
             _left = New AegisMesh(_comparison.LeftGrid.MeshAroundSolid(_cancelCompare.Token), Color.DarkBlue, My.Resources.UI_Strings.str_Left, "", AegisMesh.MeshType.Unspecified) With {.Visible = False}
             _cancelCompare.Token.ThrowIfCancellationRequested()
             _syncContextForeground.Post(Sub()
+                                            If cts.IsCancellationRequested Then Return
                                             CadViewport.CADMeshes.Add(_left)
                                             ProgressBar1.Text = My.Resources.UI_Strings.str_Meshing
                                             ProgressBar1.ProgressType = DevComponents.DotNetBar.eProgressItemType.Standard
@@ -763,6 +770,7 @@ Public Class ComparisonForm2
             _right = New AegisMesh(_comparison.RightGrid.MeshAroundSolid(_cancelCompare.Token), Color.DarkOrange, My.Resources.UI_Strings.str_Right, "", AegisMesh.MeshType.Unspecified) With {.Visible = False}
             _cancelCompare.Token.ThrowIfCancellationRequested()
             _syncContextForeground.Post(Sub()
+                                            If cts.IsCancellationRequested Then Return
                                             CadViewport.CADMeshes.Add(_right)
                                             ProgressBar1.Text = My.Resources.UI_Strings.str_Meshing
                                             ProgressBar1.ProgressType = DevComponents.DotNetBar.eProgressItemType.Standard
@@ -774,6 +782,7 @@ Public Class ComparisonForm2
             _leftOverRight = New AegisMesh(_comparison.LeftMinusRightGrid.MeshAroundSolid(_cancelCompare.Token), Color.Blue, My.Resources.UI_Strings.str_Left_Right, "", AegisMesh.MeshType.Unspecified)
             _cancelCompare.Token.ThrowIfCancellationRequested()
             _syncContextForeground.Post(Sub()
+                                            If cts.IsCancellationRequested Then Return
                                             CadViewport.CADMeshes.Add(_leftOverRight)
                                             ProgressBar1.Text = My.Resources.UI_Strings.str_Meshing
                                             ProgressBar1.ProgressType = DevComponents.DotNetBar.eProgressItemType.Standard
@@ -785,6 +794,7 @@ Public Class ComparisonForm2
             _rightOverLeft = New AegisMesh(_comparison.RightMinusLeftGrid.MeshAroundSolid(_cancelCompare.Token), Color.Orange, My.Resources.UI_Strings.str_Right_Left, "", AegisMesh.MeshType.Unspecified)
             _cancelCompare.Token.ThrowIfCancellationRequested()
             _syncContextForeground.Post(Sub()
+                                            If cts.IsCancellationRequested Then Return
                                             CadViewport.CADMeshes.Add(_rightOverLeft)
                                             ProgressBar1.Text = My.Resources.UI_Strings.str_Meshing
                                             ProgressBar1.ProgressType = DevComponents.DotNetBar.eProgressItemType.Standard
@@ -796,6 +806,7 @@ Public Class ComparisonForm2
             _intersection = New AegisMesh(_comparison.IntersectionGrid.MeshAroundSolid(_cancelCompare.Token), Color.LightGray, My.Resources.UI_Strings.str_Intersection, "", AegisMesh.MeshType.Unspecified) With {.Visible = False}
             _cancelCompare.Token.ThrowIfCancellationRequested()
             _syncContextForeground.Post(Sub()
+                                            If cts.IsCancellationRequested Then Return
                                             CadViewport.CADMeshes.Add(_intersection)
                                             ProgressBar1.Text = My.Resources.UI_Strings.str_Meshing
                                             ProgressBar1.ProgressType = DevComponents.DotNetBar.eProgressItemType.Standard
@@ -807,6 +818,7 @@ Public Class ComparisonForm2
             _intersectionOre = New AegisMesh(_comparison.IntersectionOreGrid.MeshAroundSolid(_cancelCompare.Token), Color.Pink, My.Resources.UI_Strings.str_Intersection_Ore, "", AegisMesh.MeshType.Unspecified) With {.Visible = False}
             _cancelCompare.Token.ThrowIfCancellationRequested()
             _syncContextForeground.Post(Sub()
+                                            If cts.IsCancellationRequested Then Return
                                             CadViewport.CADMeshes.Add(_intersectionOre)
                                             ProgressBar1.Text = My.Resources.UI_Strings.str_Meshing
                                             ProgressBar1.ProgressType = DevComponents.DotNetBar.eProgressItemType.Standard
@@ -818,6 +830,7 @@ Public Class ComparisonForm2
             _intersectionHost = New AegisMesh(_comparison.IntersectionHostGrid.MeshAroundSolid(_cancelCompare.Token), Color.LightGreen, My.Resources.UI_Strings.str_Intersection_Host, "", AegisMesh.MeshType.Unspecified) With {.Visible = False}
             _cancelCompare.Token.ThrowIfCancellationRequested()
             _syncContextForeground.Post(Sub()
+                                            If cts.IsCancellationRequested Then Return
                                             CadViewport.CADMeshes.Add(_intersectionHost)
                                             ProgressBar1.Text = My.Resources.UI_Strings.str_Meshing
                                             ProgressBar1.ProgressType = DevComponents.DotNetBar.eProgressItemType.Standard
@@ -829,6 +842,7 @@ Public Class ComparisonForm2
             _leftOverRightOre = New AegisMesh(_comparison.LeftMinusRightOreGrid.MeshAroundSolid(_cancelCompare.Token), Color.Violet, My.Resources.UI_Strings.str_Left_Right_Ore, "", AegisMesh.MeshType.Unspecified) With {.Visible = False}
             _cancelCompare.Token.ThrowIfCancellationRequested()
             _syncContextForeground.Post(Sub()
+                                            If cts.IsCancellationRequested Then Return
                                             CadViewport.CADMeshes.Add(_leftOverRightOre)
                                             ProgressBar1.Text = My.Resources.UI_Strings.str_Meshing
                                             ProgressBar1.ProgressType = DevComponents.DotNetBar.eProgressItemType.Standard
@@ -840,6 +854,7 @@ Public Class ComparisonForm2
             _rightOverLeftOre = New AegisMesh(_comparison.RightMinusLeftOreGrid.MeshAroundSolid(_cancelCompare.Token), Color.Red, My.Resources.UI_Strings.str_Right_Left_Ore, "", AegisMesh.MeshType.Unspecified) With {.Visible = False}
             _cancelCompare.Token.ThrowIfCancellationRequested()
             _syncContextForeground.Post(Sub()
+                                            If cts.IsCancellationRequested Then Return
                                             CadViewport.CADMeshes.Add(_rightOverLeftOre)
                                             ProgressBar1.Text = My.Resources.UI_Strings.str_Meshing
                                             ProgressBar1.ProgressType = DevComponents.DotNetBar.eProgressItemType.Standard
@@ -851,6 +866,7 @@ Public Class ComparisonForm2
             _leftOverRightHost = New AegisMesh(_comparison.LeftMinusRightHostGrid.MeshAroundSolid(_cancelCompare.Token), Color.Cyan, My.Resources.UI_Strings.str_Left_Right_Host, "", AegisMesh.MeshType.Unspecified) With {.Visible = False}
             _cancelCompare.Token.ThrowIfCancellationRequested()
             _syncContextForeground.Post(Sub()
+                                            If cts.IsCancellationRequested Then Return
                                             CadViewport.CADMeshes.Add(_leftOverRightHost)
                                             ProgressBar1.Text = My.Resources.UI_Strings.str_Meshing
                                             ProgressBar1.ProgressType = DevComponents.DotNetBar.eProgressItemType.Standard
@@ -862,6 +878,7 @@ Public Class ComparisonForm2
             _rightOverLeftHost = New AegisMesh(_comparison.RightMinusLeftHostGrid.MeshAroundSolid(_cancelCompare.Token), Color.Yellow, My.Resources.UI_Strings.str_Right_Left_Host, "", AegisMesh.MeshType.Unspecified) With {.Visible = False}
             _cancelCompare.Token.ThrowIfCancellationRequested()
             _syncContextForeground.Post(Sub()
+                                            If cts.IsCancellationRequested Then Return
                                             CadViewport.CADMeshes.Add(_rightOverLeftHost)
                                             ProgressBar1.Text = My.Resources.UI_Strings.str_Meshing
                                             ProgressBar1.ProgressType = DevComponents.DotNetBar.eProgressItemType.Standard
@@ -874,6 +891,7 @@ Public Class ComparisonForm2
             _cancelCompare.Token.ThrowIfCancellationRequested()
 
             _syncContextForeground.Post(Sub()
+                                            If _cancelCompare IsNot cts Then Return
                                             ' Four outcomes. Potential errors with error meshes,
                                             ' potential errors alone, and error meshes alone each
                                             ' show a different warning. Neither shows "complete".
@@ -908,7 +926,11 @@ Public Class ComparisonForm2
                                         End Sub, Nothing)
 
         Catch ex As Comparison.ComparisonException
-            _cancelCompare.Token.ThrowIfCancellationRequested()
+            If cts.IsCancellationRequested Then
+                _cancelCompare = Nothing
+                If _takeHost Then Invoke(Sub() Close())
+                Exit Sub
+            End If
 
             ' The comparison's own message is shown with the error image instead of results. The
             ' tree is enabled again.
@@ -928,6 +950,8 @@ Public Class ComparisonForm2
                 ' now Nothing, FormClosing lets the close through.
                 Invoke(Sub() Close())
             End If
+        Finally
+            RemoveHandler _comparison.Progress, AddressOf _comparison_ComparisonProgress
         End Try
 
     End Sub
