@@ -55,13 +55,18 @@ Public Class ComparisonUpdateProgress
                                                          ' Cancellation ends the loop with
                                                          ' OperationCanceledException, so the completion step
                                                          ' below never runs.
-                                                         currentComparison.Compare(t)
+                                                         Try
+                                                             currentComparison.Compare(t)
+                                                         Finally
+                                                             RemoveHandler currentComparison.Progress, AddressOf Me.Progressing
+                                                         End Try
                                                      Next
 
                                                      ' Reached only when every comparison finished. With
                                                      ' an empty list this runs at once.
                                                      threadSynchronizationContext.Post(Sub()
 
+                                                                                           If t.IsCancellationRequested Then Return
                                                                                            ProgressBar1.StatusText = My.Resources.UI_Strings.str_Complete
                                                                                            ProgressBar1.Value = 100
 
