@@ -69,9 +69,9 @@ Public Class CompassOverlay
             Case CompassOverlaySettings.CompassLocation.TopRight
                 lp_center = New PointF(lr_rec.X + lr_rec.Width - 4 - Settings.Scale * 12, lr_rec.Top + 4 + Settings.Scale * 12)
             Case CompassOverlaySettings.CompassLocation.LeftCenter
-                lp_center = New PointF(lr_rec.X + 4 + Settings.Scale * 12, lr_rec.Height / 2 - 4 - Settings.Scale * 12)
+                lp_center = New PointF(lr_rec.X + 4 + Settings.Scale * 12, lr_rec.Top + lr_rec.Height / 2 - 4 - Settings.Scale * 12)
             Case CompassOverlaySettings.CompassLocation.RightCenter
-                lp_center = New PointF(lr_rec.X + lr_rec.Width - 4 - Settings.Scale * 12, lr_rec.Height / 2 - 4 - Settings.Scale * 12)
+                lp_center = New PointF(lr_rec.X + lr_rec.Width - 4 - Settings.Scale * 12, lr_rec.Top + lr_rec.Height / 2 - 4 - Settings.Scale * 12)
             Case Else
                 ' Any other location falls back to bottom-left.
                 lp_center = New PointF(lr_rec.X + 4 + Settings.Scale * 12, lr_rec.Bottom - 4 - Settings.Scale * 12)
