@@ -115,7 +115,9 @@ Public Class AnnotatedPointStylePreview
             If Enabled = False Then
                 ' A grey wash at alpha 200 of 255 is drawn last, so the symbol still shows faintly
                 ' when disabled.
-                e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(200, Color.LightGray)), New Rectangle(0, 0, Width, Height))
+                Using washBrush As New SolidBrush(Color.FromArgb(200, Color.LightGray))
+                    e.Graphics.FillRectangle(washBrush, New Rectangle(0, 0, Width, Height))
+                End Using
             End If
         End If
     End Sub
