@@ -4,7 +4,7 @@ Imports calmeZo.GlobalResources
 
 Namespace Controls.PolygonStyle
 Public Class PolygonOptionsEditor
-    Private Sub OnEnabledChanged(sender As Object, e As EventArgs)
+    Private Sub OnEnabledChanged(sender As Object, e As EventArgs) Handles Me.EnabledChanged
         panel_image.BackColor = If(Enabled, Color.White, Color.LightGray)
     End Sub
     Private Sub OnEditStyle(sender As Object, e As EventArgs) Handles btn_edit.Click
