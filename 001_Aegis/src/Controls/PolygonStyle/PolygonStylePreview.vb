@@ -123,7 +123,9 @@ Public Class PolygonStylePreview
             ' Transparent fill or hatch colours show over white instead of the control's own
             ' background.
             e.Graphics.Clear(Color.White) 'White for picture
-            BasicObjectDrawer.FillComplexPolygon(New ComplexPolygonF(New PolygonF((New PointF() {New PointF(0, 0), New PointF(0, Height), New PointF(Width, Height), New PointF(Width, 0)}).ToList()), Nothing), e.Graphics, New Matrix(), Me.PolygonStyle)
+            Using m As New Matrix()
+                BasicObjectDrawer.FillComplexPolygon(New ComplexPolygonF(New PolygonF((New PointF() {New PointF(0, 0), New PointF(0, Height), New PointF(Width, Height), New PointF(Width, 0)}).ToList()), Nothing), e.Graphics, m, Me.PolygonStyle)
+            End Using
             ' Only the fill is drawn when there is no outline object, the thickness is 0.01 or
             ' less, or the colour is Transparent.
             If Not textureStyle_.Outline Is Nothing AndAlso textureStyle_.OutlineThickness > 0.01 AndAlso textureStyle_.OutlineColor <> Color.Transparent Then
@@ -141,7 +143,9 @@ Public Class PolygonStylePreview
             End If
             ' This is drawn last so the grey veil (alpha 200 of 255) covers both fill and outline.
             If Not Me.Enabled Then
-                e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(200, Color.LightGray)), New Rectangle(0, 0, Width, Height))
+                Using b As New SolidBrush(Color.FromArgb(200, Color.LightGray))
+                    e.Graphics.FillRectangle(b, New Rectangle(0, 0, Width, Height))
+                End Using
             End If
         End If
     End Sub
