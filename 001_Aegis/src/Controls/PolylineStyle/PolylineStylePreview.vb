@@ -13,11 +13,11 @@ Public Class PolylineStylePreview
 
     Public Property Color As Color
         Get
-            Return mStyle.Color
+            Return Style.Color
         End Get
         Set(ByVal value As Color)
             ' Only a real change repaints, so assigning the current color again costs no redraw.
-            If mStyle.Color <> value Then
+            If Style.Color <> value Then
                 mStyle.Color = value
                 Invalidate()
 
@@ -27,12 +27,12 @@ Public Class PolylineStylePreview
 
     Public Property Thickness As Single
         Get
-            Return mStyle.Thickness
+            Return Style.Thickness
         End Get
         Set(ByVal value As Single)
             ' Differences under 0.0001 count as equal, so floating-point rounding noise does not
             ' cause a repaint.
-            If Math.Abs(mStyle.Thickness - value) >= 0.0001 Then
+            If Math.Abs(Style.Thickness - value) >= 0.0001 Then
                 mStyle.Thickness = value
                 Invalidate()
 
@@ -42,10 +42,10 @@ Public Class PolylineStylePreview
 
     Public Property DashStyle As Drawing2D.DashStyle
         Get
-            Return mStyle.DashStyle
+            Return Style.DashStyle
         End Get
         Set(ByVal value As Drawing2D.DashStyle)
-            If mStyle.DashStyle <> value Then
+            If Style.DashStyle <> value Then
                 mStyle.DashStyle = value
                 Invalidate()
 
@@ -57,6 +57,7 @@ Public Class PolylineStylePreview
         Get
             If mStyle Is Nothing Then
                 mStyle = New LineStyle2
+                AddHandler mStyle.PropertyChanged, AddressOf DisplayPropertyChanged
             End If
             Return mStyle
         End Get
@@ -98,7 +99,9 @@ Public Class PolylineStylePreview
                 If Not Enabled Then
                     ' An alpha of 200 out of 255 lays a grey wash over the disabled preview while
                     ' leaving the line faintly visible.
-                    e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(200, Color.LightGray)), New Rectangle(0, 0, Width, Height))
+                    Using overlayBrush As New SolidBrush(Color.FromArgb(200, Color.LightGray))
+                        e.Graphics.FillRectangle(overlayBrush, New Rectangle(0, 0, Width, Height))
+                    End Using
                 End If
 
             End If
