@@ -128,74 +128,74 @@ Public Class RingCoordinateSystemControl
     End Sub
 
     Private Sub XZRRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles XZRRadioButton.CheckedChanged
-        ' The handler does not test Checked, so it also runs when this button is unchecked. The
-        ' guard and the setter's equality test are what stop repeated work.
-        If Updating Then Exit Sub
+        ' The handler returns when this button is unchecked, so only the newly checked button
+        ' stores its value. The guard and the setter's equality test are what stop repeated work.
+        If Updating OrElse Not XZRRadioButton.Checked Then Exit Sub
         SetTransformation(Transformation.XZR)
     End Sub
 
     Private Sub XYRRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles XYRRadioButton.CheckedChanged
-        If Updating Then Exit Sub
+        If Updating OrElse Not XYRRadioButton.Checked Then Exit Sub
         SetTransformation(Transformation.XYR)
     End Sub
 
     Private Sub YXRRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles YXRRadioButton.CheckedChanged
-        If Updating Then Exit Sub
+        If Updating OrElse Not YXRRadioButton.Checked Then Exit Sub
         SetTransformation(Transformation.YXR)
     End Sub
 
     Private Sub ZXRRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZXRRadioButton.CheckedChanged
-        If Updating Then Exit Sub
+        If Updating OrElse Not ZXRRadioButton.Checked Then Exit Sub
         SetTransformation(Transformation.ZXR)
     End Sub
 
     Private Sub YZRRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles YZRRadioButton.CheckedChanged
-        If Updating Then Exit Sub
+        If Updating OrElse Not YZRRadioButton.Checked Then Exit Sub
         SetTransformation(Transformation.YZR)
     End Sub
 
     Private Sub ZYRRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZYRRadioButton.CheckedChanged
-        If Updating Then Exit Sub
+        If Updating OrElse Not ZYRRadioButton.Checked Then Exit Sub
         SetTransformation(Transformation.ZYR)
     End Sub
 
     Private Sub XZLRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles XZLRadioButton.CheckedChanged
-        If Updating Then Exit Sub
+        If Updating OrElse Not XZLRadioButton.Checked Then Exit Sub
         SetTransformation(Transformation.XZL)
 
     End Sub
 
     Private Sub XYLRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles XYLRadioButton.CheckedChanged
-        If Updating Then Exit Sub
+        If Updating OrElse Not XYLRadioButton.Checked Then Exit Sub
         SetTransformation(Transformation.XYL)
 
     End Sub
 
     Private Sub YXLRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles YXLRadioButton.CheckedChanged
-        If Updating Then Exit Sub
+        If Updating OrElse Not YXLRadioButton.Checked Then Exit Sub
         SetTransformation(Transformation.YXL)
     End Sub
 
     Private Sub ZXLRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZXLRadioButton.CheckedChanged
-        If Updating Then Exit Sub
+        If Updating OrElse Not ZXLRadioButton.Checked Then Exit Sub
         SetTransformation(Transformation.ZXL)
 
     End Sub
 
     Private Sub YZLRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles YZLRadioButton.CheckedChanged
-        If Updating Then Exit Sub
+        If Updating OrElse Not YZLRadioButton.Checked Then Exit Sub
         SetTransformation(Transformation.YZL)
 
     End Sub
 
     Private Sub ZYLRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ZYLRadioButton.CheckedChanged
-        If Updating Then Exit Sub
+        If Updating OrElse Not ZYLRadioButton.Checked Then Exit Sub
         SetTransformation(Transformation.ZYL)
 
     End Sub
 
     Private Sub ZminusXLRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZminusXLRadioButton.CheckedChanged
-        If Updating Then Exit Sub
+        If Updating OrElse Not ZminusXLRadioButton.Checked Then Exit Sub
         SetTransformation(Transformation.ZminusX)
     End Sub
 
