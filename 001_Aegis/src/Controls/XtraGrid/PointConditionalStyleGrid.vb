@@ -20,8 +20,8 @@ Partial Public Class PointConditionalStyleGrid
     ''' are removed before they are added so they are never attached twice.
     ''' </summary>
     Public Sub Setup(data As List(Of PointConditionalStyle))
+        If _Ctrl IsNot Nothing Then RemoveHandler _Ctrl.DataChanged, AddressOf HandleDataChanges
         _Ctrl = New PointConditionalStyleGridController(data)
-        RemoveHandler _Ctrl.DataChanged, AddressOf HandleDataChanges
         AddHandler _Ctrl.DataChanged, AddressOf HandleDataChanges
         Me.GridControl1.DataSource = _Ctrl.DataSource
         ' Columns are generated from the data source, so DataSource has to be set first. The
@@ -175,6 +175,8 @@ Partial Public Class PointConditionalStyleGrid
     Private Sub HandleInsert(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles btn_plus.ItemClick
         _Ctrl.InsertItem()
         SetFocusedRowAndConfigureButtons(0)
+        ' Row 0 may already have had focus, and then FocusedRowChanged does not fire.
+        ConfigureButtons()
     End Sub
 
     Private Sub HandleRemove(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles btn_minus.ItemClick
