@@ -204,6 +204,7 @@ Public Class PolylineConditionalStyleGrid
 
         ' After an insert, focus goes to the first row.
         RefreshGrid(0)
+        RefreshButtons()
 
     End Sub
 #End Region
