@@ -172,6 +172,8 @@ Partial Public Class WireframeConditionalStyleGrid
     Private Sub btn_plus_ItemClick(sender As Object, e As ItemClickEventArgs) Handles btn_plus.ItemClick
         dataProvider.InsertItem()
         SetSelectedRow(0)
+        ' Row 0 may already have had focus, and then FocusedRowChanged does not fire.
+        UpdateCommandButtonState()
     End Sub
 
     Private Sub btn_minus_ItemClick(sender As Object, e As ItemClickEventArgs) Handles btn_minus.ItemClick
