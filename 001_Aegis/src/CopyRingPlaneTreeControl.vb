@@ -24,11 +24,13 @@ Public Class CopyRingPlaneTreeControl
     End Sub
 
     Public  Sub UpdateScenario(ByVal activeScenario As Scenario)
+        If _generatedRings IsNot Nothing Then DeSelectRings()
         _activeScenario = activeScenario
         PopulateStopeList()
     End Sub
 
     Public Sub UpdateStope(ByVal stope As RingSet)
+        If _generatedRings IsNot Nothing Then DeSelectRings()
         _targetStope = stope
         PopulateStopeList()
     End Sub
