@@ -251,7 +251,7 @@ Partial Public Class CostModelManager
                         closingCostModel.Revert()
                     End If
                 End If
-                closingCostModel.RemoveCostModelChangedHandlers()
+                If Not e.Cancel Then closingCostModel.RemoveCostModelChangedHandlers()
             End If
         End If
     End Sub
