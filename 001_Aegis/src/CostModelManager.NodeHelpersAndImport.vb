@@ -154,8 +154,8 @@ Partial Public Class CostModelManager
             Dim nodePath As String = node.TagString
             ' A path with an extension is treated as a file and reduced to its folder. For
             ' example, "...\Models\Sub\a.cm" searches for "...\Models\Sub". A folder name
-            ' containing a dot is therefore searched as its parent.
-            Dim folderPath As String = If(Not String.IsNullOrEmpty(Path.GetExtension(selectedPath)), Path.GetDirectoryName(selectedPath), selectedPath)
+            ' containing a dot is searched as itself when that folder exists.
+            Dim folderPath As String = If(Not Directory.Exists(selectedPath) AndAlso Not String.IsNullOrEmpty(Path.GetExtension(selectedPath)), Path.GetDirectoryName(selectedPath), selectedPath)
 
             ' Folder paths compare case-insensitively. Only folder nodes are descended, depth
             ' first, and the first match wins.
