@@ -221,6 +221,7 @@ Public Class CostModelSupergrid
         ' Without clearing, each call would add a second set of columns.
         Grid.Columns.Clear()
         Grid.GroupColumns.Clear()
+        Grid.ColumnHeader.GroupHeaders.Clear()
 
         Grid.DataSource = datasource
         Grid.EnsureVisibleAfterGrouping = True
