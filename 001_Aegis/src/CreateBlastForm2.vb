@@ -353,7 +353,7 @@ Public Class CreateBlastForm2
 
     Private Sub single_Dek_radioButton_CheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles singleDekRadioButton.CheckedChanged
 
-        If Me.singleDekRadioButton.Enabled Then
+        If Me.singleDekRadioButton.Checked Then
             Me.blst.SequencingParameters.NumberOfHolesAtOnce = 0
         End If
 
