@@ -210,7 +210,10 @@ Public Class CreateFieldForm2
                         ' The slider position is the log of the white value relative to the log of
                         ' the field maximum, clamped to 0..100. For example, white 10 with
                         ' MaxValue 100 gives 100 * log(10) / log(100) = 50.
-                        whiteValueSandSlider.Value = Math.Max(0, Math.Min(100, CInt(100 * Math.Log(_white) / Math.Log(_blast.Field.MaxValue))))
+                        Dim sliderPosition As Double = 100 * Math.Log(_white) / Math.Log(_blast.Field.MaxValue)
+                        If Not Double.IsNaN(sliderPosition) Then
+                            whiteValueSandSlider.Value = CInt(Math.Max(0, Math.Min(100, sliderPosition)))
+                        End If
                     End If
                     isSettingWhite = False
                 End If
@@ -361,8 +364,12 @@ Public Class CreateFieldForm2
     ''' </summary>
     Private Sub CreateFieldForm2_FormClosing(sender As Object, e As FormClosingEventArgs)
 
-        If cancellationSource IsNot Nothing Then
-            cancellationSource.Cancel()
+        Dim runningSource As CancellationTokenSource = cancellationSource
+        If runningSource IsNot Nothing Then
+            runningSource.Cancel()
+            If fieldThread IsNot Nothing Then
+                fieldThread.Join()
+            End If
         End If
 
         If Not fieldAccepted AndAlso _blast IsNot Nothing Then
@@ -614,12 +621,13 @@ Public Class CreateFieldForm2
         ' A previous run is cancelled and awaited before a new token source and thread replace it.
         ' The workers set cancellationSource to Nothing when they end, so a finished run is not
         ' joined again.
-        If Me.cancellationSource IsNot Nothing Then
+        Dim previousSource As CancellationTokenSource = Me.cancellationSource
+        If previousSource IsNot Nothing Then
             Me.ProgressBar1.Text = My.Resources.UI_Strings.str_Restarting
             ' DoEvents lets the restarting text paint before Join blocks the UI thread until the
             ' previous worker ends.
             Application.DoEvents()
-            Me.cancellationSource.Cancel()
+            previousSource.Cancel()
             Me.fieldThread.Join()
         End If
 
@@ -628,6 +636,7 @@ Public Class CreateFieldForm2
         ' context.
         Dim UpdateProgress As SynchronizationContext = SynchronizationContext.Current
         Me.cancellationSource = New CancellationTokenSource()
+        Dim computationToken As CancellationToken = Me.cancellationSource.Token
         ' The resolution comes from the textbox, not from the Resolution property, and is captured
         ' before the thread starts.
         Dim resolution_inBaseUnits As Double = Me.resolutionUnitNumericDisplayTextbox.Value
@@ -743,6 +752,9 @@ Public Class CreateFieldForm2
                                                 Dim scalarFieldEntity As ScalarFieldEntity = New ScalarFieldEntity(New Point3(vrd.X0, vrd.Y0, vrd.Z0), resolution_inBaseUnits * Vector3.East, resolution_inBaseUnits * Vector3.North, resolution_inBaseUnits * Vector3.Up, vrd.XRes, vrd.YRes, vrd.ZRes, fieldValues, getFieldComputationUnitConverter()).Transform(_blast.InverseTransform)
 
                                                 UpdateProgress.Post(Sub()
+                                                                        If computationToken.IsCancellationRequested Then
+                                                                            Return
+                                                                        End If
                                                                         _blast.Field = scalarFieldEntity
 
                                                                         ' A white value remembered for this method is
