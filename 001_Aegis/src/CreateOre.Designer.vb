@@ -430,7 +430,7 @@ Partial Class CreateOre
         '
         Me.OffsetYTextbox.IntegerValue = 0
         Me.OffsetYTextbox.KeyPressEventHandler = DoubleKeyPressEventHandler11
-        Me.OffsetYTextbox.Location = New System.Drawing.Point(112, 134)
+        Me.OffsetYTextbox.Location = New System.Drawing.Point(112, 159)
         Me.OffsetYTextbox.MaximumValue = 2147483647
         Me.OffsetYTextbox.MinimumValue = -2147483648
         Me.OffsetYTextbox.Name = "OffsetYTextbox"
@@ -445,7 +445,7 @@ Partial Class CreateOre
         '
         Me.OffsetXTextbox.IntegerValue = 0
         Me.OffsetXTextbox.KeyPressEventHandler = DoubleKeyPressEventHandler12
-        Me.OffsetXTextbox.Location = New System.Drawing.Point(112, 108)
+        Me.OffsetXTextbox.Location = New System.Drawing.Point(112, 134)
         Me.OffsetXTextbox.MaximumValue = 2147483647
         Me.OffsetXTextbox.MinimumValue = -2147483648
         Me.OffsetXTextbox.Name = "OffsetXTextbox"
@@ -460,7 +460,7 @@ Partial Class CreateOre
         '
         Me.OffsetZTextbox.IntegerValue = 0
         Me.OffsetZTextbox.KeyPressEventHandler = DoubleKeyPressEventHandler13
-        Me.OffsetZTextbox.Location = New System.Drawing.Point(112, 159)
+        Me.OffsetZTextbox.Location = New System.Drawing.Point(112, 108)
         Me.OffsetZTextbox.MaximumValue = 2147483647
         Me.OffsetZTextbox.MinimumValue = -2147483648
         Me.OffsetZTextbox.Name = "OffsetZTextbox"
