@@ -150,11 +150,11 @@ Public Class CreateOre
         Dim driftsPerLevel As Integer = Me.DriftsPerLevelTextbox.IntegerValue
         ' Degrees to radians. Sin gives x and cos gives y, so 0 points along +y and 90 along +x.
         Dim azimuth As Double = Me.DriftAzimuthTextbox.IntegerValue * Math.PI / 180
-        Dim w As Double = Me.oreMesh.BoundingBox.Item2.x - Me.oreMesh.BoundingBox.Item1.x + Me.OffsetXTextbox.IntegerValue
-        Dim h As Double = Me.oreMesh.BoundingBox.Item2.y - Me.oreMesh.BoundingBox.Item1.y + Me.OffsetYTextbox.IntegerValue
+        Dim w As Double = (Me.oreMesh.BoundingBox.Item2.x + Me.oreMesh.BoundingBox.Item1.x) / 2 + Me.OffsetXTextbox.IntegerValue
+        Dim h As Double = (Me.oreMesh.BoundingBox.Item2.y + Me.oreMesh.BoundingBox.Item1.y) / 2 + Me.OffsetYTextbox.IntegerValue
 
 
-        Dim l As Double = Me.oreMesh.BoundingBox.Item2.z - Me.oreMesh.BoundingBox.Item1.z + Me.OffsetZTextbox.IntegerValue
+        Dim l As Double = (Me.oreMesh.BoundingBox.Item2.z + Me.oreMesh.BoundingBox.Item1.z) / 2 + Me.OffsetZTextbox.IntegerValue
         ' Half the drift length along the azimuth. Endpoints are the centre plus or minus this, so
         ' length 100 at 90 degrees gives (50, 0, 0).
         Dim driftDirection = New Vector3(driftLength / 2 * Math.Sin(azimuth), driftLength / 2 * Math.Cos(azimuth), 0)
@@ -178,8 +178,8 @@ Public Class CreateOre
             driftStart = 0 - driftOffset + 1
             driftEnd = driftOffset
         End If
-        ' The ore's extents plus offsets are used directly as the coordinates of the pattern
-        ' centre.
+        ' The centre of the ore's bounding box plus offsets is used as the coordinates of the
+        ' pattern centre.
         Dim driftMidpoint As Point3 = New Point3(w, h, l)
         Dim tunnel As List(Of Point3) = New List(Of Point3)
         For i As Integer = levelStart To levelEnd
