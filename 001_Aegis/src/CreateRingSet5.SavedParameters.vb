@@ -240,6 +240,9 @@ Partial Public Class CreateRingSet5
     End Sub
     Private Sub RestoreParametersButton_ManageButtonClicked(sender As Object, e As EventArgs) Handles RestoreParametersButton.ManageButtonClicked
 
+        If _cachedRingsetParameters2 Is Nothing Then
+            _cachedRingsetParameters2 = New CachedRingsetParameters2()
+        End If
         Dim manageRingsSettingsForm As New ManageSavedRingSetSettingsForm(_global, _cachedRingsetParameters2.RingSetParameters)
         Dim response = manageRingsSettingsForm.ShowDialog(Me)
         ' Changes are persisted only when the dialog returns OK. The chosen template is restored
