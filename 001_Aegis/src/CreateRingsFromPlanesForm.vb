@@ -105,7 +105,7 @@ Public Class CreateRingsFromPlanesForm
             Get
                 Dim strResult As String
 
-                If Me.m_planes Is Nothing Then
+                If Me.m_planes Is Nothing OrElse Me.m_count_original_selected_planes = 0 Then
                     strResult = My.Resources.UI_Strings.str_There_are_no_selected_planes_No_rings
                 ElseIf m_ring_set Is Nothing Then
                     strResult = My.Resources.UI_Strings.str_No_active_ring_set_Cannot_create_rings
