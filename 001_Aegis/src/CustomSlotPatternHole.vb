@@ -90,11 +90,11 @@ Public Class CustomSlotPatternHole
             For Each radius In _radii
                 Dim radiusText As String = String.Empty
                 If DisplayBaseUnits Then
-                    radiusText = String.Format("{Ø0.###} (mm)", rounding.Round(Units.Length.Convert(radius, Units.Length.Unit.Meter, Units.Length.Unit.Millimeter)))
+                    radiusText = String.Format("Ø{0:0.###} (mm)", rounding.Round(Units.Length.Convert(radius, Units.Length.Unit.Meter, Units.Length.Unit.Millimeter)))
                 Else
-                    radiusText = String.Format("{Ø0.###} (in)", rounding.Round(Units.Length.Convert(radius, Units.Length.Unit.Meter, Units.Length.Unit.Inch)))
+                    radiusText = String.Format("Ø{0:0.###} (in)", rounding.Round(Units.Length.Convert(radius, Units.Length.Unit.Meter, Units.Length.Unit.Inch)))
                 End If
-                If radius = _radii.First Then
+                If returnText = String.Empty Then
                     returnText = radiusText
                 Else
                     returnText = String.Format("{0}, {1}", returnText, radiusText)
@@ -167,12 +167,12 @@ Public Class CustomSlotPatternHole
     Public Property X() As String
         Get
             If _slotPatternHole IsNot Nothing Then
-                Dim rounding As New Rounding(Rounding.RoundingOptions.Nearest, 0.0001)                                        '100 micron
+                Dim rounding As New Rounding(Rounding.RoundingOptions.Nearest, 0.0001)                                        '0.0001 of the display unit
                 Dim returnText As String
                 If DisplayBaseUnits Then
-                    returnText = String.Format("{0} (mm)", rounding.Round(_slotPatternHole.X))
+                    returnText = String.Format("{0} (mm)", rounding.Round(Units.Length.Convert(_slotPatternHole.X, Units.Length.Unit.Meter, Units.Length.Unit.Millimeter)))
                 Else
-                    returnText = String.Format("{0} (in)", rounding.Round(Units.Length.Convert(_slotPatternHole.X, Units.Length.Unit.Meter, Units.Length.Unit.Foot)))
+                    returnText = String.Format("{0} (in)", rounding.Round(Units.Length.Convert(_slotPatternHole.X, Units.Length.Unit.Meter, Units.Length.Unit.Inch)))
                 End If
                 Return returnText
             Else
@@ -185,9 +185,9 @@ Public Class CustomSlotPatternHole
             If Not Double.IsNaN(newValue) Then
                 Dim newX As Double
                 If _displayBaseUnits Then
-                    newX = newValue
+                    newX = Units.Length.Convert(newValue, Units.Length.Unit.Millimeter, Units.Length.Unit.Meter)
                 Else
-                    newX = Units.Length.Convert(newValue, Units.Length.Unit.Foot, Units.Length.Unit.Meter)
+                    newX = Units.Length.Convert(newValue, Units.Length.Unit.Inch, Units.Length.Unit.Meter)
                 End If
                 ' The check uses the new X with the current Y. It throws before writing, so
                 ' the hole does not move.
@@ -209,12 +209,12 @@ Public Class CustomSlotPatternHole
             If _slotPatternHole Is Nothing Then
                 Return String.Empty
             Else
-                Dim rounding As New Rounding(Rounding.RoundingOptions.Nearest, 0.0001)                                  '100 micron
+                Dim rounding As New Rounding(Rounding.RoundingOptions.Nearest, 0.0001)                                  '0.0001 of the display unit
                 Dim returnText As String
                 If DisplayBaseUnits Then
-                    returnText = String.Format("{0} (mm)", rounding.Round(_slotPatternHole.Y))
+                    returnText = String.Format("{0} (mm)", rounding.Round(Units.Length.Convert(_slotPatternHole.Y, Units.Length.Unit.Meter, Units.Length.Unit.Millimeter)))
                 Else
-                    returnText = String.Format("{0} (in)", rounding.Round(Units.Length.Convert(_slotPatternHole.Y, Units.Length.Unit.Meter, Units.Length.Unit.Foot)))
+                    returnText = String.Format("{0} (in)", rounding.Round(Units.Length.Convert(_slotPatternHole.Y, Units.Length.Unit.Meter, Units.Length.Unit.Inch)))
                 End If
                 Return returnText
             End If
@@ -224,9 +224,9 @@ Public Class CustomSlotPatternHole
             If Not Double.IsNaN(newValue) Then
                 Dim newY As Double
                 If _displayBaseUnits Then
-                    newY = newValue
+                    newY = Units.Length.Convert(newValue, Units.Length.Unit.Millimeter, Units.Length.Unit.Meter)
                 Else
-                    newY = Units.Length.Convert(newValue, Units.Length.Unit.Foot, Units.Length.Unit.Meter)
+                    newY = Units.Length.Convert(newValue, Units.Length.Unit.Inch, Units.Length.Unit.Meter)
                 End If
                 ' The check uses the current X with the new Y. It throws before writing, so
                 ' the hole does not move.
