@@ -308,7 +308,7 @@ Public Class CustomVariablesControl
     End Function
 
     Private Sub ImportFromClipboard()
-        Dim lines As String() = My.Computer.Clipboard.GetText().Split(vbLf.ToCharArray())
+        Dim lines As String() = My.Computer.Clipboard.GetText().Split(vbCrLf.ToCharArray())
         If lines Is Nothing OrElse lines.Count = 0 Then Return
 
         Dim varNameColumnIndex As Integer
