@@ -326,12 +326,11 @@ Public Class DetonatorForm3
     End Sub
 
     ''' <summary>
-    ''' Only ItemChanged rebuilds the detonator's list. Adding or removing rows leaves
-    ''' Detonator.PyrotechnicDelays as it stood until some row is edited.
+    ''' Editing, adding or removing rows, or a reset, rebuilds the detonator's list.
     ''' </summary>
     Private Sub _delay_binding_list_ListChanged(sender As Object, e As System.ComponentModel.ListChangedEventArgs) Handles _delay_binding_list.ListChanged
         Select Case e.ListChangedType
-            Case ListChangedType.ItemChanged
+            Case ListChangedType.ItemChanged, ListChangedType.ItemAdded, ListChangedType.ItemDeleted, ListChangedType.Reset
                 ' From here the detonator holds a new filtered list. The binding list keeps
                 ' wrapping the list it was built from, so the two are no longer the same object.
                 Me.Detonator.PyrotechnicDelays = New List(Of DetonatorDelay)
@@ -441,7 +440,7 @@ Public Class DetonatorForm3
 
         ' An Object array selects the Join overload that calls ToString, which turns the Boolean
         ' into text.
-        string_builder.AppendLine(String.Join(deliminator, New Object() {My.Resources.UI_Strings.str_Is_an_Electronic_Delay, Me.Detonator.IsPyrotechnic}))
+        string_builder.AppendLine(String.Join(deliminator, New Object() {My.Resources.UI_Strings.str_Is_an_Electronic_Delay, Not Me.Detonator.IsPyrotechnic}))
         string_builder.AppendLine(String.Join(deliminator, New String() {My.Resources.UI_Strings.str_Pyrotechnic_Delays, String.Empty}))
         string_builder.AppendLine(String.Join(deliminator,
                                   New String() {My.Resources.UI_Strings.str_Delay_Number,
