@@ -203,7 +203,9 @@ Public Class DrillDiametersForm3
             ' InvalidCastException.
             newBitDiameter = DirectCast(e.Value, Double)
             l_bitEdited = DirectCast(e.Item, DrillRigHoleDiameter)
-            For Each currentBit As DrillRigHoleDiameter In _global.ActiveProject.ActiveScenario.ActiveRingSet.Drill.AvailableHoleDiameters
+            Dim bitsToCheck As New List(Of DrillRigHoleDiameter)(_global.ActiveProject.ActiveScenario.ActiveRingSet.Drill.AvailableHoleDiameters)
+            If Not AvailBitDataGrid Is Nothing Then bitsToCheck.AddRange(AvailBitDataGrid)
+            For Each currentBit As DrillRigHoleDiameter In bitsToCheck
                 ' The edited bit is skipped by GUID, so keeping its own value is not reported as a
                 ' duplicate.
                 If currentBit.GUID = l_bitEdited.GUID Then Continue For
