@@ -188,7 +188,7 @@ Partial Public Class DrillForm2
         lEditControl.Minimum = 0
         ' The up-down editor limits the maximum hole count to 0 through 1000, in steps of 1.
         lEditControl.Maximum = 1000
-        lEditControl.DecimalPlaces = 3
+        lEditControl.DecimalPlaces = 0
         lEditControl.Increment = 1
 
 
@@ -430,9 +430,9 @@ Partial Public Class DrillForm2
                     lMaximumHoleCount = 0
                     lCell = lRow.Cells(2)
                     If lCell.IsValueNull = False Then
-                        ' DirectCast needs a boxed Integer here; AddFixedPivot seeds this cell
-                        ' with the Integer 0 to match.
-                        lMaximumHoleCount = DirectCast(lCell.Value, Integer)
+                        ' CInt accepts the editor's numeric value as well as the Integer 0 that
+                        ' AddFixedPivot seeds this cell with.
+                        lMaximumHoleCount = CInt(lCell.Value)
                     End If
 
                     Dim LenConv As LengthConverter = New LengthConverter(Length.Unit.metre, Length.Unit.millimetre)
