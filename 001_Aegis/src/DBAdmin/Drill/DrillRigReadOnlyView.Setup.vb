@@ -128,7 +128,7 @@ Partial Public Class DrillRigReadOnlyView
 
             ' The name box does not accept null strings.
             Me.RigNameTextbox.AllowNullStrings = False
-            Me.ApplyRotationLimitsGroupbox.Checked = Me.DrillRig.IgnoreRotationLimit
+            Me.ApplyRotationLimitsGroupbox.Checked = Not Me.DrillRig.IgnoreRotationLimit
 
 
             ' The Id is written only when a convention exists. Otherwise the textbox keeps its
