@@ -432,7 +432,7 @@ Partial Public Class ExplosiveForm3
             ' A blank line separates the diameter block from the comments row.
             ss.AppendLine()
         End If
-        ss.AppendFormat(_string_format, My.Resources.UI_Strings.str_Comments, textbox_comments.Text.CleanForClipboard).AppendLine()
+        ss.AppendFormat(_string_format, My.Resources.UI_Strings.str_Comments, txt_comments.Text.CleanForClipboard).AppendLine()
         Return ss
 
     End Function
