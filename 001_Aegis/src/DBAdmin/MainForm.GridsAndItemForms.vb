@@ -308,16 +308,16 @@ Partial Public Class MainForm
 		Dim tag As Object = Nothing
 
 		For Each dockBar As Bar In DotNetBarManager1.Bars
-			If item Is dockBar.Items Then
-				Dim dockItem As DockContainerItem = TryCast(item, DockContainerItem)
+			For Each entry As Object In dockBar.Items
+				Dim dockItem As DockContainerItem = TryCast(entry, DockContainerItem)
 				If dockItem IsNot Nothing Then
 					tag = dockItem.Tag
 					If tag IsNot Nothing Then
 						If tag.GetType Is formType Then
-							If TypeOf tag Is ITabbedDocument Then
-
+							If TypeOf tag Is ITabbedDocument AndAlso CType(tag, ITabbedDocument).DisplayItem Is item Then
+								Dim lastTab As Boolean = (dockBar.Items.Count = 1)
 								dockBar.CloseDockTab(dockItem)
-								DotNetBarManager1.RemoveBar(dockBar)
+								If lastTab Then DotNetBarManager1.RemoveBar(dockBar)
 								' Stops after the first matching tab, so at most one tab is closed
 								' per call.
 								Exit Sub
@@ -325,7 +325,7 @@ Partial Public Class MainForm
 						End If
 					End If
 				End If
-			End If
+			Next
 		Next
 	End Sub
 
