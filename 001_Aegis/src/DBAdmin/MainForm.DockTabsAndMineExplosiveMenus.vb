@@ -101,14 +101,18 @@ Partial Public Class MainForm
         End If
         btn_close_all.Enabled = CountOpenDocuments() > 0
     End Sub
-    Private Function AddItem(Of T As ICoreEntity)(ByVal Name As String, ByVal repo As IRepository(Of T)) As T
+    Private Function AddItem(Of T As {ICoreEntity, IUnique, IModifyUnique, IStreamable, ICloneable, IDirty, New})(ByVal Name As String, ByVal repo As PersistableRepository(Of T)) As T
 
         Dim cnt As Integer = 1
 
         While repo.GetItem(New DisplayProviderIdentification(cnt, String.Empty)) IsNot Nothing
             cnt += 1
         End While
-        Return repo.GetNewItem()
+        Dim newItem As T = repo.GetNewItem()
+        ' The item takes the given name, numbered as GetNewItem numbers one that an item holds.
+        newItem.ID = Name
+        newItem.ID = repo.GetUniqueName(newItem)
+        Return newItem
 
     End Function
     Private Sub Mines_NPG_ContextMenuStrip_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles MinesContextMenuStrip.Opening
