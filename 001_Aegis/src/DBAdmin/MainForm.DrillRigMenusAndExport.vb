@@ -154,10 +154,10 @@ Namespace DBAdmin
             Dim path = UserPrompts.BrowseFolderDialogPrompt(Me, My.Resources.UI_Strings.str_Select_the_folder_to_export_the_mines, String.Empty)
             If Not String.IsNullOrEmpty(path) Then
                 For Each item As UUBase.Common.Core.Mine In RepositoryService.Mines.Items()
-                    ' The file name is the item's name plus the extension. Two items with the same
-                    ' name map to one path, so the later export writes to the file the earlier one
-                    ' wrote.
-                    Dim filename As String = String.Format("{0}{1}", item.Name, ProjectConstants.MineFileExtension)
+                    ' The file name is the item's name, passed through MakeSafeFilename, plus the
+                    ' extension. Two items with the same name map to one path, so the later export
+                    ' writes to the file the earlier one wrote.
+                    Dim filename As String = String.Format("{0}{1}", UUBase.Common.files.Paths.MakeSafeFilename(item.Name, CChar(String.Empty)), ProjectConstants.MineFileExtension)
                     Export(item, IO.Path.Combine(path, filename))
                 Next
 
@@ -171,7 +171,7 @@ Namespace DBAdmin
             Dim path = UserPrompts.BrowseFolderDialogPrompt(Me, My.Resources.UI_Strings.str_Select_the_folder_to_export_the, String.Empty)
             If Not String.IsNullOrEmpty(path) Then
                 For Each item As Supplier In RepositoryService.Suppliers.Items()
-                    Dim filename As String = String.Format("{0}{1}", item.Name, ProjectConstants.SupplierFileExtension)
+                    Dim filename As String = String.Format("{0}{1}", UUBase.Common.files.Paths.MakeSafeFilename(item.Name, CChar(String.Empty)), ProjectConstants.SupplierFileExtension)
                     Export(item, IO.Path.Combine(path, filename))
                 Next
                 System.Windows.Forms.MessageBox.Show(Me, My.Resources.UI_Strings.str_Export_complete, "Aegis")
@@ -182,7 +182,7 @@ Namespace DBAdmin
             Dim path = UserPrompts.BrowseFolderDialogPrompt(Me, My.Resources.UI_Strings.str_Select_the_folder_to_export_the1, String.Empty)
             If Not String.IsNullOrEmpty(path) Then
                 For Each item As UUBase.Common.Core.Explosive In RepositoryService.Explosives.Items()
-                    Dim filename As String = String.Format("{0}{1}", item.Name, ProjectConstants.ExplosiveFileExtension)
+                    Dim filename As String = String.Format("{0}{1}", UUBase.Common.files.Paths.MakeSafeFilename(item.Name, CChar(String.Empty)), ProjectConstants.ExplosiveFileExtension)
                     Export(item, IO.Path.Combine(path, filename))
                 Next
                 System.Windows.Forms.MessageBox.Show(Me, My.Resources.UI_Strings.str_Export_complete, "Aegis")
@@ -195,7 +195,7 @@ Namespace DBAdmin
             Dim path = UserPrompts.BrowseFolderDialogPrompt(Me, My.Resources.UI_Strings.str_Select_the_folder_to_export_the_rocks, String.Empty)
             If Not String.IsNullOrEmpty(path) Then
                 For Each item As Rock In RepositoryService.Rocks.Items()
-                    Dim filename As String = String.Format("{0}{1}", item.Name, ProjectConstants.RockFileExtension)
+                    Dim filename As String = String.Format("{0}{1}", UUBase.Common.files.Paths.MakeSafeFilename(item.Name, CChar(String.Empty)), ProjectConstants.RockFileExtension)
                     Export(item, IO.Path.Combine(path, filename))
                 Next
                 System.Windows.Forms.MessageBox.Show(Me, My.Resources.UI_Strings.str_Export_complete, "Aegis")
@@ -208,7 +208,7 @@ Namespace DBAdmin
             Dim path = UserPrompts.BrowseFolderDialogPrompt(Me, My.Resources.UI_Strings.str_Select_the_folder_to_export_the2, String.Empty)
             If Not String.IsNullOrEmpty(path) Then
                 For Each item As UUBase.Common.Core.Primer In RepositoryService.Primers.Items()
-                    Dim filename As String = String.Format("{0}{1}", item.Name, ProjectConstants.PrimerFileExtension)
+                    Dim filename As String = String.Format("{0}{1}", UUBase.Common.files.Paths.MakeSafeFilename(item.Name, CChar(String.Empty)), ProjectConstants.PrimerFileExtension)
                     Export(item, IO.Path.Combine(path, filename))
                 Next
                 System.Windows.Forms.MessageBox.Show(Me, My.Resources.UI_Strings.str_Export_complete, "Aegis")
@@ -220,7 +220,7 @@ Namespace DBAdmin
             Dim path = UserPrompts.BrowseFolderDialogPrompt(Me, My.Resources.UI_Strings.str_Select_the_folder_to_export_the3, String.Empty)
             If Not String.IsNullOrEmpty(path) Then
                 For Each item As UUBase.Common.Core.Detonator In RepositoryService.Detonators.Items()
-                    Dim filename As String = String.Format("{0}{1}", item.Name, ProjectConstants.DetonatorFileExtension)
+                    Dim filename As String = String.Format("{0}{1}", UUBase.Common.files.Paths.MakeSafeFilename(item.Name, CChar(String.Empty)), ProjectConstants.DetonatorFileExtension)
                     Export(item, IO.Path.Combine(path, filename))
                 Next
                 System.Windows.Forms.MessageBox.Show(Me, My.Resources.UI_Strings.str_Export_complete, "Aegis")
@@ -231,7 +231,7 @@ Namespace DBAdmin
             Dim path = UserPrompts.BrowseFolderDialogPrompt(Me, My.Resources.UI_Strings.str_Select_the_folder_to_export_the_drill, String.Empty)
             If Not String.IsNullOrEmpty(path) Then
                 For Each item As DrillRig In RepositoryService.DrillRigs.Items()
-                    Dim filename As String = String.Format("{0}{1}", item.Name, ProjectConstants.DrillFileExtension)
+                    Dim filename As String = String.Format("{0}{1}", UUBase.Common.files.Paths.MakeSafeFilename(item.Name, CChar(String.Empty)), ProjectConstants.DrillFileExtension)
                     Export(item, IO.Path.Combine(path, filename))
                 Next
                 System.Windows.Forms.MessageBox.Show(Me, My.Resources.UI_Strings.str_Export_complete, "Aegis")
