@@ -221,8 +221,10 @@ Partial Public Class MainForm
 		PrintPreview()
 	End Sub
 	Private Sub PrintPreview()
-		' Requires an active project, because its header supplies the CreatedBy text.
-		PrintHelper.DisplayPrintPreview(PrintHelper.CreatePrintableFormDocument(Me, _global.ActiveProject.Header.CreatedBy))
+		' The active project's header supplies the CreatedBy text; with no project it is empty.
+		Dim createdBy As String = String.Empty
+		If _global.ActiveProject IsNot Nothing Then createdBy = _global.ActiveProject.Header.CreatedBy
+		PrintHelper.DisplayPrintPreview(PrintHelper.CreatePrintableFormDocument(Me, createdBy))
 	End Sub
 	Private Sub ScreenCapture(ByVal sender As Object, ByVal e As System.EventArgs) Handles CopyToClipboardMenuItem.Click
 		ScreenCapture()
