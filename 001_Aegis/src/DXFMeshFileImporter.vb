@@ -131,11 +131,11 @@ Public Class DXFMeshFileImporter
             End If
 
             ' Reached only if every step above succeeded; on any exception AegisMeshes keeps its
-            ' previous value and the error is swallowed.
+            ' previous value and the error is passed on to the caller.
             Me.AegisMeshes = allMeshes
 
         Catch ex As Exception
-
+            Throw
         Finally
             RemoveHandler document.ReportProgress, AddressOf OnDocumentReportProgress
         End Try
