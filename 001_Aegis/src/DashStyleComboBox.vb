@@ -96,8 +96,6 @@ Public Class DashStyleComboBox
         Dim ds As DashStyle? = ParseStyle(If(Me.SelectedItem Is Nothing, Nothing, Me.SelectedItem.ToString))
         RaiseEvent DashStyleSelected(ds)
 
-        MyBase.OnSelectedIndexChanged(e)
-
     End Sub
     Public Property AllowNullDash As Boolean
         Get
