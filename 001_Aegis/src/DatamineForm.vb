@@ -12,7 +12,7 @@ Public Class DatamineForm
         m_datamineReader = New DatamineFileReader(fileName)
     End Sub
 
-    Private Sub okButton_Click(sender As Object, e As EventArgs)
+    Private Sub okButton_Click(sender As Object, e As EventArgs) Handles okButton.Click
         Dim str As String
         m_datamineReader.Read()
         str = m_datamineReader.ToString
@@ -20,9 +20,9 @@ Public Class DatamineForm
     End Sub
 
     ''' <summary>
-    ''' The Handles clause binds okButton's Click here, so pressing that button closes the window.
+    ''' Closes the window.
     ''' </summary>
-    Private Sub cancelButton_Click(sender As Object, e As EventArgs) Handles okButton.Click
+    Private Sub cancelButton_Click(sender As Object, e As EventArgs)
         Me.Close()
     End Sub
 
