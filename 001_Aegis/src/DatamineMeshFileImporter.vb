@@ -34,14 +34,14 @@ Public Class DatamineMeshFileImporter
 
         Try
             reader.read()
-            ' If read throws, Meshes keeps its previous value and the error is swallowed.
+            ' If read throws, Meshes keeps its previous value and the error is passed on to the caller.
             Me.Meshes = reader.meshes
         Catch ex As Exception
-
+            Throw
+        Finally
+            ' Runs after both success and a read failure.
+            RemoveHandler reader.ReportProgress, AddressOf OnReaderReportProgress
         End Try
-
-        ' Runs after both success and a swallowed read failure.
-        RemoveHandler reader.ReportProgress, AddressOf OnReaderReportProgress
 
     End Sub
 
