@@ -53,15 +53,17 @@ Public Class DatamineStringFileImporter
 
         Dim reader As New StringReader(Me._FileName, unitConv)
         AddHandler reader.ReportProgress, AddressOf Me.ProgressHandler
-        ' Any read failure is caught here and leaves Strings as it was.
+        ' Any read failure leaves Strings as it was and is passed on as the worker's error.
         Try
             reader.Read()
             Me.Strings = reader.Strings
 
         Catch ex As Exception
+            Throw
+        Finally
+            ' Runs even after a failed read, so the reader stops calling back into this worker.
+            RemoveHandler reader.ReportProgress, AddressOf Me.ProgressHandler
         End Try
-        ' Runs even after a failed read, so the reader stops calling back into this worker.
-        RemoveHandler reader.ReportProgress, AddressOf Me.ProgressHandler
     End Sub
 
 
