@@ -346,7 +346,7 @@ Partial Public Class DebugForm
             explosive = _global.ActiveProject.LoadingParameters.Explosive
         End If
 
-        Dim chargeCsvPath = Aegis.Common.UserPrompts.OpenFileDialogPrompt(CType(Me, Control), "Import CSV file with charge data", "csv", String.Empty)
+        Dim chargeCsvPath = Aegis.Common.UserPrompts.OpenFileDialogPrompt(CType(Me, Control), "Import CSV file with charge data", "CSV Files (*.csv)|*.csv|All Files (*.*)|*.*", String.Empty)
 
         If IO.File.Exists(chargeCsvPath) Then
             Using parser As Microsoft.VisualBasic.FileIO.TextFieldParser = New Microsoft.VisualBasic.FileIO.TextFieldParser(chargeCsvPath)
