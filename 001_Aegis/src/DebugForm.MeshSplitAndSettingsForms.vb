@@ -11,6 +11,7 @@ Partial Public Class DebugForm
     Private Sub AegisVersionTestButton_Click(sender As Object, e As EventArgs) Handles UnitConversionTestButton.Click
         Dim F As New UnitConversionTest(_global)
         F.ShowDialog(Me)
+        F.Dispose()
     End Sub
 
     Private Sub btn_split_mesh_form_Click(sender As Object, e As EventArgs)
@@ -334,11 +335,12 @@ Partial Public Class DebugForm
         'Seems to be a pointer issue so remove/add 
         _global.ActiveProject.CADMeshes.Remove(Mesh)
         ' The Finally puts the mesh back in the project even if reorienting throws. The exception
-        ' is swallowed and nothing is shown to the user.
+        ' is shown to the user.
         Try
             Mesh.OrientNormalsOutwards()
             Return
         Catch ex As Exception
+            MessageBox.Show(Me, $"Could not reorient the mesh normals.{vbNewLine}{vbNewLine}{ex.Message}")
             Return
         Finally
             _global.ActiveProject.CADMeshes.Add(Mesh)
@@ -379,10 +381,11 @@ Partial Public Class DebugForm
                 'Seems to be a pointer issue so remove/add 
                 _global.ActiveProject.CADMeshes.Remove(cadmesh)
                 ' As with normal repair, the mesh goes back into the project whether Weld succeeds
-                ' or throws, and errors are not reported.
+                ' or throws, and errors are reported.
                 Try
                     cadmesh.Weld()
                 Catch ex As Exception
+                    MessageBox.Show(Me, $"Could not weld the mesh.{vbNewLine}{vbNewLine}{ex.Message}")
                 Finally
                     _global.ActiveProject.CADMeshes.Add(cadmesh)
                 End Try
