@@ -106,7 +106,7 @@ Partial Public Class DebugForm
         Dim idDelim As Char = "/"
 
         Dim output As New Text.StringBuilder
-        output.AppendLine(String.Join(delimitter, New String() {"Scenario Id", "Ringset Id", "Report Id", "Page Id", "Page Name", "Report Item Name", "File Size (bytes)"}))
+        output.AppendLine(String.Join(delimitter, New String() {"Scenario Id/Ringset Id/Report Id", "Report Size (bytes)", "Page Total", "Page Number", "Page Size (bytes)", "Report Item Name", "File Size (bytes)"}))
 
         For Each scenario As Scenario In _global.ActiveProject.Scenarios
             Dim scenarioID As String = scenario.Id
