@@ -43,7 +43,10 @@ Partial Public Class DebugForm
 
                     End If
 
-                    IREDES_Stopes.Rings.Add(CreateIREDESRing(ringEntity))
+                    Dim iredesRing As IREDES.Core.Ring = CreateIREDESRing(ringEntity)
+                    If iredesRing IsNot Nothing Then
+                        IREDES_Stopes.Rings.Add(iredesRing)
+                    End If
 
                 Next
                 Using frm As New UI.IREDESOutput(New List(Of IREDES.Core.Stope) From {IREDES_Stopes}, _global.Theme.GradientStartColor, _global.Theme.GradientEndColor, _global)
@@ -115,10 +118,12 @@ Partial Public Class DebugForm
             xdoc.Save(fs)
 
         End Using
-        ' File.Copy does not overwrite. It throws if a file of that name is already in the folder,
-        ' including when the chosen file already sits there. The XML has already been written by
-        ' then.
-        System.IO.File.Copy(FileName, System.IO.Path.Combine(outputFolder, System.IO.Path.GetFileName(FileName)))
+        ' File.Copy replaces a file of that name already in the folder. When the chosen file
+        ' already sits there, no copy is made.
+        Dim copyTarget As String = System.IO.Path.Combine(outputFolder, System.IO.Path.GetFileName(FileName))
+        If Not String.Equals(System.IO.Path.GetFullPath(FileName), System.IO.Path.GetFullPath(copyTarget), StringComparison.OrdinalIgnoreCase) Then
+            System.IO.File.Copy(FileName, copyTarget, True)
+        End If
     End Sub
 
     Private Function CreateIREDESRing(ByVal ringEntity As RingEntity) As IREDES.Core.Ring
