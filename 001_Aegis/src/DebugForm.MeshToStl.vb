@@ -268,7 +268,7 @@ Partial Public Class DebugForm
                 ' count as separate points.
                 If p1 IsNot p0 Then
                     For Each p2 In l
-                        If p2 IsNot p1 Then
+                        If p2 IsNot p1 AndAlso p2 IsNot p0 Then
                             Dim p = New Plane3(p0, p1, p2)
                             Dim sd As Double = 0
                             For Each po In l
