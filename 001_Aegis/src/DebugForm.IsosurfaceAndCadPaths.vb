@@ -219,6 +219,9 @@ Partial Public Class DebugForm
     End Sub
 
     Private Sub Button15_Click(sender As Object, e As EventArgs) Handles Button15.Click
+        If _global.ActiveProject Is Nothing OrElse _global.ActiveProject.ActiveScenario Is Nothing OrElse _global.ActiveProject.ActiveScenario.ActiveRingSet Is Nothing Then
+            Return
+        End If
         Using form = New IsosurfaceRingsForm(_global, _global.ActiveProject.ActiveScenario.ActiveRingSet)
             form.ShowDialog()
         End Using
