@@ -138,7 +138,7 @@ Partial Public Class DebugForm
             ' stopped.
             Dim timeOutmilliseconds As Integer = 600000
 
-            If dmProcess.WaitForExit(timeOutmilliseconds) Then
+            If dmProcess IsNot Nothing AndAlso dmProcess.WaitForExit(timeOutmilliseconds) Then
                 resultsFileName = IO.Path.Combine(resultsFolder, "")
                 If File.Exists(resultsFileName) Then
                     MessageBox.Show(Me, "", "", MessageBoxButtons.OK, MessageBoxIcon.Warning)
