@@ -330,6 +330,10 @@ Partial Public Class DebugForm
         ' Unsubscribe first so a later state ending does not open another voxelize form.
         RemoveHandler aqmv.StateEnded, AddressOf VoxelizeMeshSelectionEnded
 
+        If SelectMeshState.getInstance.SelectionSet.Count = 0 Then
+            Me.Visible = True
+            Exit Sub
+        End If
         Dim mesh = SelectMeshState.getInstance.SelectionSet(0)
         Dim subform = New VoxelizeMeshForm(_global, mesh)
         DirectCast(subform, Form).Show(Me)
