@@ -266,7 +266,7 @@ Public Class MesherNew
 
 		' mu is where the linear fit crosses zero. For example, v1 = -0.5 and v2 = 1.5 give mu =
 		' 0.25, a quarter of the way from p1; v1 = 0 puts the vertex on p1.
-		Dim mu As Double = v1 / (v1 - v2)
+		Dim mu As Double = If(v1 = v2, 0.0, v1 / (v1 - v2))
 		Dim p As New Point3((1 - mu) * p1.X + mu * p2.X, (1 - mu) * p1.Y + mu * p2.Y, (1 - mu) * p1.Z + mu * p2.Z)
 
 		' The index is taken before Add because it equals the position the new point will get.
