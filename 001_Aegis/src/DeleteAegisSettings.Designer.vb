@@ -81,6 +81,7 @@ Partial Class DeleteAegisSettings
         'okButton
         '
         resources.ApplyResources(Me.okButton, "okButton")
+        Me.okButton.Enabled = False
         Me.okButton.Name = "okButton"
         Me.okButton.UseVisualStyleBackColor = True
         '
