@@ -19,9 +19,16 @@ namespace DevExpress.Data.Filtering
     public enum FunctionCategory { Text }
 
     /// <summary>A function that criteria can call by its name, once registered.</summary>
-    public interface ICustomFunctionDisplayAttributes
+    public interface ICustomFunctionOperator
     {
         string Name { get; }
+        object Evaluate(params object[] operands);
+        Type ResultType(params Type[] operands);
+    }
+
+    /// <summary>A registered function as the filter editor lists it.</summary>
+    public interface ICustomFunctionDisplayAttributes : ICustomFunctionOperator
+    {
         string DisplayName { get; }
         string Description { get; }
         FunctionCategory Category { get; }
@@ -30,8 +37,6 @@ namespace DevExpress.Data.Filtering
         int MaxOperandCount { get; }
         bool IsValidOperandCount(int count);
         bool IsValidOperandType(int operandIndex, int operandCount, Type type);
-        object Evaluate(params object[] operands);
-        Type ResultType(params Type[] operands);
     }
 
     /// <summary>What an expression reads its properties from, and how it compares strings.</summary>
@@ -64,15 +69,8 @@ namespace DevExpress.Data.Filtering
         public static CriteriaOperator Parse(string criteria) =>
             string.IsNullOrWhiteSpace(criteria) ? null : new CriteriaParser(criteria).ParseAll();
 
-        /// <summary>A call of the custom function registered under the name, without operands; null when none is.</summary>
-        public static CriteriaOperator GetCustomFunction(string functionName)
-        {
-            lock (customFunctions)
-            {
-                if (!customFunctions.TryGetValue(functionName, out ICustomFunctionDisplayAttributes function)) return null;
-                return new CriteriaOperator(c => function.Evaluate(), new string[0]);
-            }
-        }
+        /// <summary>The custom function registered under the name; null when none is.</summary>
+        public static ICustomFunctionOperator GetCustomFunction(string functionName) => FindCustomFunction(functionName);
 
         public static void RegisterCustomFunction(ICustomFunctionDisplayAttributes function)
         {

@@ -74,7 +74,7 @@ Public Class StringListContainsCustomFunctionOperator
 
 	<MethodImpl(MethodImplOptions.NoInlining)>
 	Public Shared Sub Register()
-		Dim function_op As CriteriaOperator = CriteriaOperator.GetCustomFunction(FunctionName)
+		Dim function_op As ICustomFunctionOperator = CriteriaOperator.GetCustomFunction(FunctionName)
 		' Registers only when nothing is registered under this name yet, so repeated calls add the
 		' function once.
 		If function_op Is Nothing Then
