@@ -275,7 +275,7 @@ Public Class DimensionReportItem2
             Dim normVec As VectorF = perpVec.Norm()
 
             If _hasText Then
-                Dim str As String = String.Format("{0}", _iRoundingPrecision)
+                Dim str As String = String.Format("F{0}", _iRoundingPrecision)
                 ' Drawing units are taken as hundredths of an inch and multiplied by Scale
                 ' before conversion. For a 200-unit line at Scale 50 that is 200 * 50 / 100 =
                 ' 100 in, shown as 2.54 m.
