@@ -254,6 +254,7 @@ Public Class PivotPointDisplaySettings
 
         ' Fields are written directly, so loading raises no PropertyChanged for these values.
         Me.vShowPivotPoints = bitem.ShowPivotPoints
+        Me.vPivotPointColor = bitem.PivotPointColor
         Me.vshowpivotautomaticname = bitem.ShowPivotAutomaticName
         Me.vautonamingsequence = bitem.PivotAutomaticNameSequence
         Me.vautonamingsequencereverse = bitem.PivotAutomaticNameSequenceReverse
@@ -265,9 +266,11 @@ Public Class PivotPointDisplaySettings
     End Sub
 
     Public Overridable Function Clone() As IBindableObject Implements IBindableObject.Clone
-        ' MemberwiseClone copies references, so the list is replaced next to keep the clone
-        ' from sharing the source's list.
+        ' MemberwiseClone copies references, so the listeners, the collection and the list are
+        ' replaced next to keep the clone from sharing the source's.
         Dim p As PivotPointDisplaySettings = MemberwiseClone()
+        p.PropertyChangedEvent = Nothing
+        p.NameTextFormatCollection = New UUBase.Common.DataStructures.ObservableCollectionWithElementPropertyChanged(Of PivotNameFormatSettings)
         p.vnametextformats = New List(Of PivotNameFormatSettings)
         p.vShowPivotPoints = Me.ShowPivotPoints
         p.vPivotPointColor = Me.PivotPointColor
@@ -288,6 +291,7 @@ Public Class PivotPointDisplaySettings
         Dim item = TryCast(obj, PivotPointDisplaySettings)
         If item Is Nothing Then Return False
         If Not item.ShowPivotPoints = Me.ShowPivotPoints OrElse
+            Not item.PivotPointColor = Me.PivotPointColor OrElse
             Not item.ShowPivotAutomaticName = Me.ShowPivotAutomaticName OrElse
             Not item.PivotAutomaticNameSequence = Me.PivotAutomaticNameSequence OrElse
             Not item.PivotAutomaticNameSequenceReverse = Me.PivotAutomaticNameSequenceReverse Then Return False
