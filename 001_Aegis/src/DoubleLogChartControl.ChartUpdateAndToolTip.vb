@@ -61,7 +61,7 @@ Partial Public Class DoubleLogChartControl
                 yu = DoubleExtensions.FormatDecimal(yValue, CurrentYAxisConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
                 ru = DoubleExtensions.FormatDecimal(r, CurrentSDConverter, Not DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
 
-                xyz = String.Format("{0}{4}{1}{6}{2}{5}{4}{3}{7}{5}{8}", seriesName, Environment.NewLine, Me.hyperLinkXAxis, xys, xu, Environment.NewLine, Me.hyperLinkCalculated, ys, yu, Environment.NewLine, Me.hyperLinkYAxis, rs, ru)
+                xyz = String.Format("{0}{1}{2} {3} {4}{5}{6} {7} {8}{9}{10} {11} {12}", seriesName, Environment.NewLine, Me.hyperLinkXAxis, xys, xu, Environment.NewLine, Me.hyperLinkCalculated, ys, yu, Environment.NewLine, Me.hyperLinkYAxis, rs, ru)
                 ToolTip1.SetToolTip(Chart1, xyz)
 
             End If
@@ -113,6 +113,8 @@ Partial Public Class DoubleLogChartControl
             ' The Bitmap is read from the stream while the stream is still open, which GDI+ needs
             ' for an image loaded from a stream.
             Chart1.SaveImage(ms, ChartImageFormat.Png)
+            ' The clipboard may keep this Bitmap and read it when the image is asked for, so it is
+            ' not disposed here.
             Clipboard.SetImage(New Bitmap(ms))
         End Using
     End Sub
