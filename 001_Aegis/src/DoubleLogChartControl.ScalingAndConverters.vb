@@ -325,9 +325,9 @@ Partial Public Class DoubleLogChartControl
     <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)> _
     Private ReadOnly Property CurrentPressureConverter() As PressureConverter
         Get
-            ' When this is reached through CurrentYAxisConverter, IsPPVShown is False, so that
-            ' path always returns the PsiMega converter.
-            If IsPPVShown Then
+            ' Base units return the MilliPaMega converter; otherwise the PsiMega converter is
+            ' returned.
+            If DisplayBaseUnits Then
                 If m_converterPressure Is Nothing Then
                     m_converterPressure = New PressureConverter(Pressure.unit.MilliPaKilo, Pressure.unit.MilliPaMega)
                 End If
