@@ -46,6 +46,19 @@ Namespace Aegis.Analysis
             End Using
         End Sub
 
+        <Fact>
+        Public Sub RowsSelectedTogetherAreTheOnesDeleted()
+            Using grid As New AttenuationGrid()
+                Dim kept = PointOnLine(20, 1200, 1.6)
+                grid.RowBindingList = New BindingList(Of AttenuationDataPoint)(New List(Of AttenuationDataPoint)({PointOnLine(1, 1200, 1.6), PointOnLine(4, 1200, 1.6), kept}))
+                grid.PrimaryGrid.SetSelectedRows(0, 2, True)
+
+                grid.DeleteSelectedRows()
+
+                Assert.Same(kept, grid.RowBindingList.Single())
+            End Using
+        End Sub
+
     End Class
 
 End Namespace

@@ -272,6 +272,31 @@ Namespace Aegis.ImportExport
             End Try
         End Sub
 
+        <Fact>
+        Public Sub ScenarioExportedToIredesWhenItsFirstRingSetHasNoDrillRig()
+            ExportingTo("x",
+                Sub(window, file)
+                    Dim folder = Path.GetDirectoryName(file)
+                    Dim scenario = window.Settings.ActiveProject.ActiveScenario
+                    ' A ring set with no drill rig yet, ahead of the drilled one: the export leaves it out. (The scenario's
+                    ' menu names its commands by hidden strings, so the export is called directly.)
+                    scenario.RingSets.Insert(0, New Global.Aegis.RingSet("Stope 0", Global.Aegis.RingSet.SourceType.Generated))
+                    For Each re In window.RingSet.RingEntities
+                        re.Ring.PivotPoints.Add(New Point3(2, re.Ring.Holes(0).Collar.y, -1.5))
+                    Next
+                    TestUIThread.Answering(window.Main,
+                              Sub(form)
+                                  form.Controls.Find("OutputFolderTextBox", True).Single().Text = folder
+                                  CType(form.Controls.Find("RingTreeView", True).Single(), TreeView).Nodes(0).Checked = True
+                                  form.Controls.Find("OKButton", True).OfType(Of Button)().Single().PerformClick()
+                              End Sub,
+                              Sub() GetType(Global.Aegis.Main).Assembly.GetType("Actions.IREDESActions").GetMethod("ExportScenarioToIREDESFile").Invoke(Nothing, {scenario, window.Main, window.Settings}))
+                    For Each re In window.RingSet.RingEntities
+                        Assert.Single(Directory.GetFiles(folder, "*.xml"), Function(f) Path.GetFileNameWithoutExtension(f).Contains(re.Id))
+                    Next
+                End Sub)
+        End Sub
+
     End Class
 
 End Namespace

@@ -186,6 +186,22 @@ Namespace Aegis.Project
             Assert.Equal(9.0, readHole.Charges(0).To, 6)
         End Sub
 
+        <Fact>
+        Public Sub BlastAddedToAScenarioIsUndoneLeavingTheActiveBlastAsItWas()
+            Dim project As New AegisProject()
+            Dim scenario = project.ActiveScenario
+            Dim active As New Global.Aegis.Blast("First")
+            scenario.Blasts.Add(active)
+            scenario.ActiveBlast = active
+
+            Dim add As New Global.Aegis.AddNewBlastToScenarioCommand(scenario)
+            add.Execute()
+            add.Undo()
+
+            Assert.Same(active, scenario.Blasts.Single())
+            Assert.Same(active, scenario.ActiveBlast)
+        End Sub
+
     End Class
 
 End Namespace
