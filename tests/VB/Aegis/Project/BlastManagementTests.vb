@@ -67,6 +67,45 @@ Namespace Aegis.Project
             Assert.False(model.UndoableActionsAvailable)
         End Sub
 
+        ''' <summary>
+        ''' Removing the first of three blasts from the blast management window: the slot decks, whose charges are the
+        ''' slot holes' charges, follow their blasts down by one once, and keep their firing order.
+        ''' </summary>
+        <Fact>
+        Public Sub RemovingABlastMovesTheSlotDecksOfLaterBlastsDownOnce()
+            Dim ring As Ring = Nothing
+            Dim project = NewProjectWithChargedRing(ring)
+            Dim slot As New Slot()
+            ring.Slot = slot
+            For i As Integer = 0 To 1
+                Dim hole As New Hole("S" & (i + 1), New Polyline({New Point3(i + 0.5, 0, 0), New Point3(i + 0.5, 0, 10)}), 0.045)
+                ' A charged slot's charges carry the slot's firing order.
+                Dim charge As New Charge(hole.Polyline.CloneSection(2.0, 9.0), New Explosive("ANFO", "ANFO", 850, 3.7, Nothing), 0.04) With {.Sequence = i + 1}
+                hole.Charges.Add(charge)
+                slot.Holes.Add(hole)
+                Dim deck As New SlotDeck(2.0, 9.0, slot)
+                deck.Charges.Add(charge)
+                slot.Decks.Add(deck)
+            Next
+            Dim blasts = {New Global.Aegis.Blast("B1"), New Global.Aegis.Blast("B2"), New Global.Aegis.Blast("B3")}
+            For Each b In blasts
+                project.ActiveScenario.Blasts.Add(b)
+            Next
+            Dim io As New Global.Aegis.BlastManagementFormInteractionObject(project)
+            Dim assign = Sub(h As Hole, b As Global.Aegis.Blast)
+                             io.SelectedHoles.Clear()
+                             io.SelectedHoles.Add(h)
+                             io.AssignSelectedChargesToBlast(b)
+                         End Sub
+            assign(ring.Holes(0), blasts(0))
+            assign(slot.Holes(0), blasts(1))
+            assign(slot.Holes(1), blasts(2))
+
+            io.RemoveBlast(blasts(0))
+            Assert.Equal({0, 1}, slot.Decks.Select(Function(d) d.BlastId))
+            Assert.Equal({1, 2}, slot.Decks.Select(Function(d) d.Charges(0).Sequence))
+        End Sub
+
     End Class
 
 End Namespace
