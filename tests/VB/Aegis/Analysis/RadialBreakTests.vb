@@ -31,6 +31,31 @@ Namespace Aegis.Analysis
             Assert.InRange(controller.BreakRadius, 0.051, radius - 0.01)
         End Sub
 
+        ''' <summary>
+        ''' The calculator's Clear keeps the hole diameter and pattern: choosing the same explosive and rock again gives the
+        ''' break radius back.
+        ''' </summary>
+        <Fact>
+        Public Sub ClearedCalculatorGivesTheBreakRadiusBackForTheSameProducts()
+            Dim repository As New Global.UUBase.Data.Core.Files.CompressedFlatFileRepositoryService(Global.Aegis.ProjectConstants.DefaultDatabasePath)
+            repository.Load()
+            Dim explosive = repository.Explosives.Items.First()
+            Dim rock = repository.Rocks.Items.First()
+            Dim controller As New Global.Aegis.BreakController()
+            controller.SetDatabaseExplosive(explosive)
+            controller.SetDatabaseRock(rock)
+            controller.HoleDiameter = 0.102
+            controller.Spacing = 3
+            controller.Burden = 2.5
+            Dim radius = controller.BreakRadius
+            Assert.False(Double.IsNaN(radius))
+
+            controller.Clear()
+            controller.SetDatabaseExplosive(explosive)
+            controller.SetDatabaseRock(rock)
+            Assert.Equal(radius, controller.BreakRadius, 6)
+        End Sub
+
     End Class
 
 End Namespace
