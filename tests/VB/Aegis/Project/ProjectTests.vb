@@ -202,6 +202,50 @@ Namespace Aegis.Project
             Assert.Same(active, scenario.ActiveBlast)
         End Sub
 
+        <Fact>
+        Public Sub BulkSplitKeepsTheLowerPieceWhenALaterDistanceLiesPastTheCharge()
+            Dim ringSet As Global.Aegis.RingSet = Nothing
+            Dim project = NewProjectWithRingSet(ringSet)
+            Dim re = ringSet.RingEntities(0)
+            Dim hole = re.Ring.Holes(0)
+            hole.Charges.Clear()
+            hole.Charges.Add(New Charge(hole.Polyline.CloneSection(2.0, 8.0), Explosive, 0.04))
+            Dim panel As New Global.Aegis.BulkOpSplitCharge(New Global.Aegis.GlobalSettings() With {.ActiveProject = project})
+            DirectCast(panel.Controls.Find("DistanceFromCollarTextbox", True).Single(), Global.CalteNor.Common.BindingComponents.UnitNumericDisplayDelimitedTextbox).Values = New List(Of Double) From {5.0, 12.0}
+            Dim ticked As New Global.Aegis.SelectableRingObjectsTree.CheckedItems(re)
+            ticked.CheckedHoles.Add(hole)
+
+            Call New Global.Aegis.BulkSplitCharges(project.ActiveScenario, panel).DoProcess(New Dictionary(Of Global.Aegis.RingEntity, Global.Aegis.SelectableRingObjectsTree.CheckedItems) From {{re, ticked}})
+            ' 5 m splits the charge from 2 m to 8 m; 12 m lies past the lower piece, which stays whole.
+            Assert.Equal({2.0, 5.0}, hole.Charges.Select(Function(c) Math.Round(c.From, 6)))
+            Assert.Equal({5.0, 8.0}, hole.Charges.Select(Function(c) Math.Round(c.To, 6)))
+        End Sub
+
+        <Fact>
+        Public Sub DelayNumberGivesThePrimeTimeOfItsDelayInSeconds()
+            Dim charge As Charge = Nothing
+            NewRingWithOneCharge(charge)
+            Dim detonator As New Detonator("D1", "Nonel", True, 0) With {.PyrotechnicDelays = New List(Of DetonatorDelay) From {New DetonatorDelay(3, 0.075)}}
+            charge.primingPoints.Add(New PrimingPoint(1, charge, Nothing, detonator, 1, 1))
+
+            Dim number As New Global.Aegis.Commands.PrimingPoints.UpdatePrimingPointDelayNumberCommand(charge.primingPoints.ToList(), 3)
+            number.Execute()
+            Assert.Equal(0.075, charge.primingPoints(0).PrimeTime, 6)
+        End Sub
+
+        <Fact>
+        Public Sub PrimingRulesAppliedToUnprimedRingsAreUndone()
+            Dim charge As Charge = Nothing
+            Dim re = NewRingWithOneCharge(charge)
+            Dim rules = New List(Of PrimingRule) From {New PrimingRule() With {.Distance = 1.0, .Primer = New Primer("P1", "Booster", 0.1, 0.05, 0.4), .Detonator = New Detonator("D1", "Nonel", True, 0)}}
+
+            Dim apply As New Global.Aegis.Commands.RingEntityList.UpdateSelectedRingsWithPrimingRulesCommand(rules, re.RingSet, {re}.ToList())
+            apply.Execute()
+            Assert.Single(charge.primingPoints)
+            apply.Undo()
+            Assert.Empty(charge.primingPoints)
+        End Sub
+
     End Class
 
 End Namespace
