@@ -106,6 +106,21 @@ Namespace Aegis.Project
             Assert.Equal({1, 2}, slot.Decks.Select(Function(d) d.Charges(0).Sequence))
         End Sub
 
+        <Fact>
+        Public Sub MergeOfBlastsPickedOutOfOrderIsUndoneToTheOldOrder()
+            Dim ring As Ring = Nothing
+            Dim project = NewProjectWithChargedRing(ring)
+            Dim blasts = {"A", "B", "C", "D"}.Select(Function(n) New Global.Aegis.Blast(n)).ToList()
+            blasts.ForEach(Sub(b) project.ActiveScenario.Blasts.Add(b))
+            project.ActiveScenario.ActiveBlast = blasts(0)
+            Dim io As New Global.Aegis.BlastManagementFormInteractionObject(project)
+
+            io.MergeBlasts(blasts(0), {blasts(3), blasts(1)})
+            Assert.Equal({"A", "C"}, project.ActiveScenario.Blasts.Select(Function(b) b.Id))
+            io.Undo()
+            Assert.Equal({"A", "B", "C", "D"}, project.ActiveScenario.Blasts.Select(Function(b) b.Id))
+        End Sub
+
     End Class
 
 End Namespace
