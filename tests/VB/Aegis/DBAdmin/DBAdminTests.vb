@@ -176,6 +176,25 @@ Namespace Aegis.DBAdmin
             Assert.Equal(count, _repository.DrillRigs.Count)
         End Sub
 
+        <Fact>
+        Public Sub FixedPivotHoleCountTypedInItsEditorIsKept()
+            Dim rig = _repository.DrillRigs.Items.First()
+            Using editor As New Global.Aegis.DBAdmin.Drill.DrillForm2(_global, rig)
+                editor.Show()
+                Member(Of TabControl)(editor, "TabControl1").SelectedTab = Member(Of TabPage)(editor, "TabPage1")
+                Member(Of DevComponents.DotNetBar.Controls.CheckBoxX)(editor, "UseFixedPivotsCheckBox").Checked = True
+                Dim add = Member(Of DevComponents.DotNetBar.ButtonX)(editor, "AddFixedPivotButton")
+                add.PerformClick()
+                Dim count = DirectCast(Member(Of DevComponents.DotNetBar.SuperGrid.SuperGridControl)(editor, "FixedPivotGrid").PrimaryGrid.Rows(0), DevComponents.DotNetBar.SuperGrid.GridRow).Cells(2)
+                Assert.True(count.BeginEdit(True))
+                DirectCast(count.EditControl, NumericUpDown).Value = 3
+                count.EndEdit()
+                ' A second pivot writes the grid back to the rig.
+                add.PerformClick()
+                Assert.Equal({3, 0}, rig.FixedPivots.Select(Function(p) p.MaximumHoleCount))
+            End Using
+        End Sub
+
     End Class
 
 End Namespace

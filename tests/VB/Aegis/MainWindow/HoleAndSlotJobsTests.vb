@@ -126,6 +126,36 @@ Namespace Aegis.MainWindow
             End Using
         End Sub
 
+        <Fact>
+        Public Sub SlotHolePickedShowsItsDiameterAndTakesATypedPosition()
+            Using window As New RibbonWindow()
+                window.Main.ShowChildForm(New Global.Aegis.SlotPatternEditor3(window.Settings, Nothing))
+                Application.DoEvents()
+                Dim editor = Application.OpenForms.OfType(Of Global.Aegis.SlotPatternEditor3)().Single()
+                Dim drawing = RibbonWindow.Inner(Of Global.Aegis.SlotEditor)(editor)
+                Dim centre As New MouseEventArgs(MouseButtons.Left, 1, drawing.Width \ 2, drawing.Height \ 2, 0)
+                Dim clickCentre = Sub()
+                                      For Each handler In {"OnMouseMove", "OnMouseClick"}
+                                          GetType(Global.Aegis.SlotEditor).GetMethod(handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(drawing, {centre})
+                                      Next
+                                  End Sub
+                Dim insert = BarItem(editor, "btn_insert_hole")
+                insert.SubItems.OfType(Of ButtonItem)().First().RaiseClick()
+                clickCentre()
+                ' The insert button pressed again goes back to picking, and the hole is clicked.
+                insert.RaiseClick()
+                clickCentre()
+                Dim hole = DirectCast(RibbonWindow.Inner(Of Global.Aegis.StromaPropertyGrid)(editor).SelectedObject, Global.Aegis.CustomSlotPatternHole)
+                ' Closed unsaved, the editor asks whether to save: No.
+                ModalDialogs.Answer(Function(f) f.GetType().Name = "MessageBoxForm", Sub(message) message.Controls.OfType(Of Button)().Single(Function(b) b.Text = "No").PerformClick())
+                Assert.StartsWith("Ø", hole.Diameters)
+                ' The grid shows inches, so a typed 12 is a foot.
+                hole.X = "12"
+                Assert.Equal(0.3048, drawing.Slot.Holes.Single().X, 6)
+                Assert.Equal("12 (in)", hole.X)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
