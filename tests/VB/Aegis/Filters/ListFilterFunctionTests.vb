@@ -20,6 +20,18 @@ Namespace Aegis.Filters
             Assert.NotEqual(contains.Name, notContains.Name)
         End Sub
 
+        <Fact>
+        Public Sub WireframeStylesRegisterTheListFunctionsForEachStyle()
+            ' Every style's criteria registers the list functions again before it is read.
+            Dim tagged As New Global.Aegis.AegisMesh() With {.DescriptiveTags = New List(Of String) From {"Pipe"}}
+            Dim untagged As New Global.Aegis.AegisMesh()
+            Dim noTags As New Global.Aegis.WireframeConditionalStyle() With {.Criteria = "IsNullOrEmpty([Tags])"}
+            Dim withTags As New Global.Aegis.WireframeConditionalStyle() With {.Criteria = "Not IsNullOrEmpty([Tags])"}
+            Dim styles = Global.Aegis.Criteria.AegisMeshCriteriaFilter.CreateStyleDictionary(New List(Of Global.Aegis.AegisMesh) From {tagged, untagged}, New List(Of Global.Aegis.WireframeConditionalStyle) From {noTags, withTags})
+            Assert.Same(withTags, styles(tagged))
+            Assert.Same(noTags, styles(untagged))
+        End Sub
+
     End Class
 
 End Namespace
