@@ -195,6 +195,28 @@ Namespace Aegis.DBAdmin
             End Using
         End Sub
 
+        <Fact>
+        Public Sub AllMinesAreExportedWhateverTheirNames()
+            Dim folder = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+            Directory.CreateDirectory(folder)
+            Try
+                _repository.Mines.Items.First().Name = "North/South"
+                Using window = OpenWindow()
+                    ' The folder as the folder dialog leaves it, then OK; then the message that the export is complete.
+                    ModalDialogs.Answer(Function(f) TypeOf ModalDialogs.DialogOf(f) Is FolderBrowserDialog,
+                                        Sub(f)
+                                            GetType(FolderBrowserDialog).GetField("selectedPath", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(ModalDialogs.DialogOf(f), folder)
+                                            f.DialogResult = DialogResult.OK
+                                        End Sub)
+                    ModalDialogs.Answer(Function(f) f.GetType().Name = "MessageBoxForm", Sub(message) message.Close())
+                    Click(window, "ExportAllMinesMenuItem")
+                End Using
+                Assert.True(File.Exists(Path.Combine(folder, "NorthSouth" & Global.Aegis.ProjectConstants.MineFileExtension)))
+            Finally
+                Directory.Delete(folder, True)
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
