@@ -38,7 +38,8 @@ namespace DevComponents.AdvTree
         public string Name { get; set; }
         public object Tag { get; set; }
         public object DataKey { get; set; }
-        public string TagString { get; set; }
+        /// <summary>The node's Tag as a string (a folder node's path); setting it sets the Tag.</summary>
+        public string TagString { get => Tag as string; set => Tag = value; }
         public object ContextMenu { get; set; }
 
         /// <summary>A control shown over the node's first cell.</summary>
