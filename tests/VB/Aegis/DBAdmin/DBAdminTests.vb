@@ -176,6 +176,47 @@ Namespace Aegis.DBAdmin
             Assert.Equal(count, _repository.DrillRigs.Count)
         End Sub
 
+        <Fact>
+        Public Sub FixedPivotHoleCountTypedInItsEditorIsKept()
+            Dim rig = _repository.DrillRigs.Items.First()
+            Using editor As New Global.Aegis.DBAdmin.Drill.DrillForm2(_global, rig)
+                editor.Show()
+                Member(Of TabControl)(editor, "TabControl1").SelectedTab = Member(Of TabPage)(editor, "TabPage1")
+                Member(Of DevComponents.DotNetBar.Controls.CheckBoxX)(editor, "UseFixedPivotsCheckBox").Checked = True
+                Dim add = Member(Of DevComponents.DotNetBar.ButtonX)(editor, "AddFixedPivotButton")
+                add.PerformClick()
+                Dim count = DirectCast(Member(Of DevComponents.DotNetBar.SuperGrid.SuperGridControl)(editor, "FixedPivotGrid").PrimaryGrid.Rows(0), DevComponents.DotNetBar.SuperGrid.GridRow).Cells(2)
+                Assert.True(count.BeginEdit(True))
+                DirectCast(count.EditControl, NumericUpDown).Value = 3
+                count.EndEdit()
+                ' A second pivot writes the grid back to the rig.
+                add.PerformClick()
+                Assert.Equal({3, 0}, rig.FixedPivots.Select(Function(p) p.MaximumHoleCount))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub AllMinesAreExportedWhateverTheirNames()
+            Dim folder = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+            Directory.CreateDirectory(folder)
+            Try
+                _repository.Mines.Items.First().Name = "North/South"
+                Using window = OpenWindow()
+                    ' The folder as the folder dialog leaves it, then OK; then the message that the export is complete.
+                    ModalDialogs.Answer(Function(f) TypeOf ModalDialogs.DialogOf(f) Is FolderBrowserDialog,
+                                        Sub(f)
+                                            GetType(FolderBrowserDialog).GetField("selectedPath", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(ModalDialogs.DialogOf(f), folder)
+                                            f.DialogResult = DialogResult.OK
+                                        End Sub)
+                    ModalDialogs.Answer(Function(f) f.GetType().Name = "MessageBoxForm", Sub(message) message.Close())
+                    Click(window, "ExportAllMinesMenuItem")
+                End Using
+                Assert.True(File.Exists(Path.Combine(folder, "NorthSouth" & Global.Aegis.ProjectConstants.MineFileExtension)))
+            Finally
+                Directory.Delete(folder, True)
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
