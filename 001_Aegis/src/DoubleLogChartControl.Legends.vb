@@ -134,7 +134,7 @@ Partial Public Class DoubleLogChartControl
 
             Dim strIntersect As String = intersectSD.FormatDecimal(CurrentSDConverter, DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
 
-            stsSeries.LegendText = String.Format("Best Fit = {0}{1} @ {2}{3}{4}", {strLegend, vbTab, lbl_Strength, strStrength, vbTab, lbl_SD, strIntersect, vbTab})
+            stsSeries.LegendText = String.Format("Best Fit = {0}{1} @ {2}{3}{4}{5}{6}{7}", {strLegend, vbTab, lbl_Strength, strStrength, vbTab, lbl_SD, strIntersect, vbTab})
             stsSeries.IsVisibleInLegend = True
         Else
             stsSeries.IsVisibleInLegend = False
@@ -176,7 +176,7 @@ Partial Public Class DoubleLogChartControl
             Dim STStrength As String = (k * sd ^ -b).FormatDecimal(CurrentYAxisConverter, False, DisplayedDigits, DisplayTrailingZeros, True, " "c)
             Dim intersectSD As String = b.FormatDecimal(DisplayedDigits, DisplayTrailingZeros)
 
-            sts.LegendText = String.Format("Best Fit = {0}{1} @ {2}{3}{4}", {pvaLegend, vbTab, lbl_K, STStrength, vbTab, lbl_B, intersectSD, vbTab})
+            sts.LegendText = String.Format("Best Fit = {0}{1} @ {2}{3}{4}{5}{6}{7}", {pvaLegend, vbTab, lbl_K, STStrength, vbTab, lbl_B, intersectSD, vbTab})
             sts.IsVisibleInLegend = True
 
             ' With the same k = 1000 and b = 2, a free face at f = 20 gives 1000 * 20^-2 = 2.5.
@@ -184,7 +184,7 @@ Partial Public Class DoubleLogChartControl
             If f > 0 Then
                 Dim sisStrength As String = (k * f ^ -b).FormatDecimal(CurrentYAxisConverter, False, DisplayedDigits, DisplayTrailingZeros, True, " "c)
                 Dim intersectSD2 As String = f.FormatDecimal(CurrentSDConverter, DisplayBaseUnits, DisplayedDigits, DisplayTrailingZeros, True, " "c)
-                scs.LegendText = String.Format("FIT = {0}{1} @ {2}{3}{4}", {pvbLegend, vbTab, lbl_FitStrength, sisStrength, vbTab, lbl_FitSD, lbl_SD, intersectSD2, vbTab})
+                scs.LegendText = String.Format("FIT = {0}{1} @ {2}{3}{4}{5}{6}{7}{8}", {pvbLegend, vbTab, lbl_FitStrength, sisStrength, vbTab, lbl_FitSD, lbl_SD, intersectSD2, vbTab})
                 scs.IsVisibleInLegend = True
             End If
             ' A successful projection ends here, so the fallback below runs only when k, b or sd
@@ -340,11 +340,12 @@ Partial Public Class DoubleLogChartControl
 
             ' foundMin keeps the MPa value. The axis gets kPa, so 0.37 MPa becomes 370 kPa and the
             ' minimum becomes 100.
+            Dim axisMin As Double = tmpmin
             If DisplayBaseUnits = False AndAlso CanBeReflected Then
-                tmpmin = Pressure.Convert(tmpmin, Pressure.unit.MPa, Pressure.unit.kPa)
+                axisMin = Pressure.Convert(tmpmin, Pressure.unit.MPa, Pressure.unit.kPa)
             End If
 
-            Me.Chart1.ChartAreas.Item(0).AxisY.Minimum = 10 ^ (Math.Floor(Math.Log10(tmpmin)))
+            Me.Chart1.ChartAreas.Item(0).AxisY.Minimum = 10 ^ (Math.Floor(Math.Log10(axisMin)))
         ElseIf YMin > 0 Then
             Me.Chart1.ChartAreas.Item(0).AxisY.Minimum = 10 ^ (Math.Floor(Math.Log10(YMin)))
         End If
