@@ -46,7 +46,7 @@ Partial Public Class DoubleLogChartControl
             Chart1.ChartAreas(0).AxisX.Minimum = axisMin
 
             ' Two decades above the minimum's decade, so a minimum of 1 gives 100.
-            axisMax = Math.Pow(10, Math.Floor(Math.Log10(axisMin)) + 2)
+            axisMax = Math.Pow(10, Math.Floor(Math.Log10(If(DisplayBaseUnits, axisMin, CurrentSDConverter.ConvertToBase(axisMin)))) + 2)
             If Not DisplayBaseUnits Then 'Model-Base to Display-Base
                 axisMax = CurrentSDConverter.ConvertFromBase(axisMax)
             End If
@@ -75,7 +75,7 @@ Partial Public Class DoubleLogChartControl
             End If
             Chart1.ChartAreas(0).AxisX.Minimum = axisMin
 
-            axisMax = Math.Pow(10, Math.Floor(Math.Log10(axisMin)) + 2)
+            axisMax = Math.Pow(10, Math.Floor(Math.Log10(If(DisplayBaseUnits, axisMin, CurrentSDConverter.ConvertToBase(axisMin)))) + 2)
             If Not DisplayBaseUnits Then 'Model-Base to Display-Base
                 axisMax = CurrentSDConverter.ConvertFromBase(axisMax)
             End If
