@@ -203,7 +203,9 @@ Partial Public Class DoubleLogChartControl
             Dim boreholeWall As Double = lineSet.DefaultCurve.SDBoreholeWall
             Dim freeFace As Double = lineSet.DefaultCurve.FreeFace
             startX = System.Math.Max(startX, boreholeWall)
-            endX = System.Math.Min(endX, freeFace)
+            If freeFace > 0 Then
+                endX = System.Math.Min(endX, freeFace)
+            End If
         Next
 
         AddPointToSeries(series, startX, YAxisValue)
