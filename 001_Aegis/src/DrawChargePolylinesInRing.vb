@@ -49,6 +49,10 @@ Public Class DrawChargePolylinesInRing
         Set(value As ChargePolylineDisplaySettings)
             If value Is _settings Then Return
 
+            If _settings IsNot Nothing Then
+                RemoveHandler _settings.PropertyChanged, AddressOf ReRender
+            End If
+
             _settings = value
             If _settings IsNot Nothing Then
                 AddHandler _settings.PropertyChanged, AddressOf ReRender
