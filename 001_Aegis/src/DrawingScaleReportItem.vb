@@ -240,17 +240,17 @@ Public Class DrawingScaleReportItem
 
     ''' <summary>
     ''' Turns a paper offset from the bar's left end into a label. The offset times Scale / 100 is
-    ''' read as inches, so offset 100 at Scale 48 is 48 in = 4 ft. Feet are used for Imperial, or
-    ''' for Project when a project exists and is not metric. Every other case, including Project
-    ''' with no project, gets millimetres.
+    ''' read as inches, so offset 100 at Scale 48 is 48 in = 4 ft. Millimetres are used for Metric, or
+    ''' for Project when a project exists and is metric. Every other case, including Project
+    ''' with no project, gets feet.
     ''' </summary>
     Private Function computeScaleDisplays(scalePosition As Single) As String
         Dim displayText As String
         Dim convertedLength As Double
         convertedLength = Length.Convert(scalePosition * Scale / 100, Length.Unit.Inches, Length.Unit.Millimeter)
         displayText = convertedLength.ToString(UI_Strings.String3794)
-        If Units = UnitType.Imperial OrElse
-            (_project IsNot Nothing AndAlso Units = UnitType.Project AndAlso Not _project.Metric) Then
+        If Not (Units = UnitType.Metric OrElse
+            (_project IsNot Nothing AndAlso Units = UnitType.Project AndAlso _project.Metric)) Then
             convertedLength = Length.Convert(scalePosition * Scale / 100, Length.Unit.Inches, Length.Unit.Feet)
             displayText = convertedLength.ToString(UI_Strings.str_ft3)
         End If
@@ -265,7 +265,9 @@ Public Class DrawingScaleReportItem
 
             ' Font must be set before drawing. The text is built as a path so its bounds can be
             ' measured and the whole path moved before filling.
-            gp.AddString(text, Font.FontFamily, Font.Style, Font.Size, textLocation, New StringFormat)
+            Using sf As StringFormat = New StringFormat
+                gp.AddString(text, Font.FontFamily, Font.Style, Font.Size, textLocation, sf)
+            End Using
 
             Dim bounds As RectangleF = gp.GetBounds()
             ' The 4-unit inflation leaves a gap between the text and the anchor point. TopLeft is
@@ -300,9 +302,10 @@ Public Class DrawingScaleReportItem
             Dim moveVector As PointF = subtract(textLocation, anchorPoint)
 
             ' Translate so that the anchor point of the bounds is at the text location
-            Dim moveMatrix As Drawing2D.Matrix = New Drawing2D.Matrix
-            moveMatrix.Translate(moveVector.X, moveVector.Y, Drawing2D.MatrixOrder.Append)
-            gp.Transform(moveMatrix)
+            Using moveMatrix As Drawing2D.Matrix = New Drawing2D.Matrix
+                moveMatrix.Translate(moveVector.X, moveVector.Y, Drawing2D.MatrixOrder.Append)
+                gp.Transform(moveMatrix)
+            End Using
             Using sb As SolidBrush = New SolidBrush(textColor)
                 g.FillPath(sb, gp)
             End Using
@@ -361,7 +364,7 @@ Public Class DrawingScaleReportItem
     ''' <summary>
     ''' Cuts the bar in half until a piece's rounded length in whole mm or feet is odd. Each even
     ''' piece keeps its right half and recurses on its left half. Example: a 16 ft bar gives 0-1,
-    ''' 1-2, 2-4, 4-8 and 8-16 ft. Recursion stops only at an odd rounded length, and the list
+    ''' 1-2, 2-4, 4-8 and 8-16 ft. Recursion stops at an odd or zero rounded length, and the list
     ''' always ends up with at least one piece.
     ''' </summary>
     Private Sub splitRectangle(rect As RectangleF, rectangleList As List(Of RectangleF))
@@ -377,7 +380,7 @@ Public Class DrawingScaleReportItem
             End If
             'If odd keep it at this level don't subdivide it
             '
-            If divisions Mod 2 = 0 Then
+            If divisions <> 0 AndAlso divisions Mod 2 = 0 Then
                 ' Split
                 '
                 Dim rectTuple As Tuple(Of RectangleF, RectangleF) = halveRectangle(rect)
