@@ -116,6 +116,9 @@ Public Class DriftApproximationForm
         Set(value As String)
             If Not String.Equals(Me.mMeshName, value) Then
                 Me.mMeshName = value
+                If Me.approximationMesh IsNot Nothing Then
+                    Me.approximationMesh.Id = Me.mMeshName
+                End If
                 Me.nameStromaTextbox.Text = Me.mMeshName
                 RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(MESH_NAME_PROPERTY_IDENTIFIER))
             End If
@@ -385,10 +388,17 @@ Public Class DriftApproximationForm
                         ' The result is typed Unspecified, so the next run's query for Void meshes
                         ' does not voxelise a previous approximation.
                         Dim theVoidApproximation = New AegisMesh(resultMesh, Color.Gray, My.Resources.UI_Strings.str_vox_void, "", AegisMesh.MeshType.Unspecified)
+
+                        ' If Result has no Id, throw exception
+                        If HasBadId(theVoidApproximation) Then
+                            Throw New Exception()
+                        End If
                         ' Drawing changes and control updates must happen on the UI thread. This
                         ' callback runs there and takes the mesh name current at that moment.
                         uiSynchronizationContext.Post(New SendOrPostCallback(
                                 Sub()
+                                    ' A run cancelled since this was posted leaves the drawing and controls untouched.
+                                    If token.IsCancellationRequested Then Return
                                     ' Set id and add to Drawing
                                     theVoidApproximation.Id = Me.mMeshName
                                     ProgressBar1.Style = ProgressBarStyle.Marquee
@@ -402,11 +412,6 @@ Public Class DriftApproximationForm
                                     Me.approximationMesh = theVoidApproximation
                                     Me.aegisCancellationTokenSource = Nothing
                                 End Sub), Nothing)
-
-                        ' If Result has no Id, throw exception
-                        If HasBadId(theVoidApproximation) Then
-                            Throw New Exception()
-                        End If
                     Catch ex As System.OperationCanceledException
                         Me.aegisCancellationTokenSource = Nothing
                         ' Do nothing here, we want to cancel this part of the processing
@@ -434,6 +439,13 @@ Public Class DriftApproximationForm
 
                 End Sub)
             meshApproximationThread.Start()
+        Else
+            ' Without a mesh or polyline there is nothing to approximate around, so the previous
+            ' preview cannot be accepted.
+            If Me.aegisCancellationTokenSource IsNot Nothing Then
+                Me.aegisCancellationTokenSource.Cancel()
+            End If
+            okButton.Enabled = False
         End If
     End Sub
 
