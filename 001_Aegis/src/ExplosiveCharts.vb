@@ -8,9 +8,9 @@ Public Class ExplosiveCharts
 
 #Region "Properties"
     Private _showWarningWhenNoVODCurve As Boolean
-    Public PI_SHOW_WARNING_WHEN_NO_VOD_CURVE As String
+    Public PI_SHOW_WARNING_WHEN_NO_VOD_CURVE As String = "ShowWarningWhenNoVODCurve"
 
-    <DefaultValue(True)>
+    <DefaultValue(False)>
     Public Property ShowWarningWhenNoVODCurve As Boolean
         Get
             Return _showWarningWhenNoVODCurve
@@ -28,7 +28,7 @@ Public Class ExplosiveCharts
 
     Private _showDesignDiammeter As Boolean
 
-    Public PI_SHOW_DESIGN_DIAMETER As String
+    Public PI_SHOW_DESIGN_DIAMETER As String = "ShowDesignDiameter"
 
     <DefaultValue(False)>
     Public Property ShowDesignDiameter As Boolean
