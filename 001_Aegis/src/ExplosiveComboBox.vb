@@ -184,8 +184,8 @@ Partial Public Class ExplosiveComboBox
 
         DropDownColumnsHeaders =
                     String.Join(Environment.NewLine,
-                      My.Resources.UI_Strings.str_ID1,
                       My.Resources.UI_Strings.str_Name1,
+                      My.Resources.UI_Strings.str_ID1,
                       My.Resources.UI_Strings.str_Density,
                       My.Resources.UI_Strings.str_Manufacturer)
 
