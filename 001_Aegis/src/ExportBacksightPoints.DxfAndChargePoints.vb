@@ -36,8 +36,8 @@ Public Class ExportBacksightPointsToDXF
                 Return 0
             End If
             For Each rs In _RingSets
-                If rs.RingEntities Is Nothing OrElse rs.RingEntities.Count <> 0 Then
-                    number = AddPointsFromRingEntities(sets, rs.RingEntities.ToList)
+                If rs.RingEntities IsNot Nothing AndAlso rs.RingEntities.Count <> 0 Then
+                    number += AddPointsFromRingEntities(sets, rs.RingEntities.ToList)
                 End If
             Next
         End If
