@@ -64,7 +64,7 @@ Public Class ExportBacksightPointsToCSV
                 Dim ringset_id = If(ring_entity.RingSet IsNot Nothing, ring_entity.RingSet.ID.WrapInQuotes(_delimiter), String.Empty)
                 Dim ring_id = ring_entity.Id.WrapInQuotes(_delimiter)
                 ' A ring with zero holes writes nothing, and its slot holes are skipped with it.
-                If ring_entity?.Ring?.Holes?.Count = 0 Then
+                If ring_entity?.Ring?.Holes Is Nothing OrElse ring_entity.Ring.Holes.Count = 0 Then
 
                 Else
 
@@ -235,7 +235,7 @@ Public Class ExportBacksightPointsToDM
                 Next
             End If
             ' Slot holes follow the ring's own holes and use the same skip rule.
-            If ring_entity.Ring.Slot?.Holes IsNot Nothing Then
+            If ring_entity.Ring?.Slot?.Holes IsNot Nothing Then
                 For Each hole_item As Hole In ring_entity.Ring.Slot.Holes
                     If _writeHole(points, hole_item, ring_entity) = False Then
                         count += 1
