@@ -47,7 +47,7 @@ Public Class ExportHoleCollarsToCSV
 
     Private Sub WriteToStream(str As Stream, is_metric As Boolean)
 
-        Dim length_converter As New LengthConverter(Length.Unit.METER, Length.Unit.D_INCH)
+        Dim length_converter As New LengthConverter(Length.Unit.METER, Length.Unit.FOOT)
 
         Using sw = New StreamWriter(str)
 

@@ -189,6 +189,23 @@ Namespace Aegis.ImportExport
         End Sub
 
         <Fact>
+        Public Sub HoleCollarsExportedToCsvInAnImperialProjectAreWrittenInFeet()
+            ExportingTo("collars.csv",
+                Sub(window, file)
+                    window.Settings.ActiveProject.Metric = False
+                    TestUIThread.Answering(window.Main, Sub(dialog) Save(dialog, "(*.csv)", file), Sub() Run(window.Main, "ExportHoleCollars", window.RingSet))
+                    Dim feet = Length.Convert(1, Length.Unit.metre, Length.Unit.foot)
+                    Dim collars = window.RingSet.GetHoleCollars().Select(Function(c) New Point3(c.Item1.x * feet, c.Item1.y * feet, c.Item1.z * feet)).ToList()
+                    ' A header, then ring, hole, easting, northing and elevation a row.
+                    Dim rows = IO.File.ReadAllLines(file).Skip(1).Select(Function(l) l.Split(","c).Skip(2).Select(AddressOf Double.Parse).ToArray()).ToList()
+                    Assert.Equal(collars.Count, rows.Count)
+                    For i = 0 To collars.Count - 1
+                        Assert.True(New Point3(rows(i)(0), rows(i)(1), rows(i)(2)).EffectivelyEquals(collars(i), 0.000001), "collar " & i)
+                    Next
+                End Sub)
+        End Sub
+
+        <Fact>
         Public Sub RingsTickedInTheUploadWizardReachTheDrillingDataService()
             ' The service's replacement on a free port of this machine, with its user and one site.
             Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
