@@ -43,7 +43,7 @@ Public Class ExportHolesToCSV
             point_id = t.Item2
             stope = t.Item3
           End If
-          sw.WriteLine(String.Format(format_string, section.WrapInQuotes(), point_id.WrapInQuotes(), stope.WrapInQuotes(), hole_id.WrapInQuotes(), orgx, orgy, orgz, destx, desty, destz))
+          sw.WriteLine(String.Format(format_string, hole_id, stope.WrapInQuotes(), section.WrapInQuotes(), point_id.WrapInQuotes(), orgx, orgy, orgz, destx, desty, destz))
         Next
         sw.Flush()
       End Using
