@@ -185,8 +185,12 @@ Partial Public Class ExportLaserLineMarkersToDXF
             ' Loop through the outline points
             Dim new_point_list As List(Of Point3D) = New List(Of Point3D)
 
-            ' Every marker must have a MarkerLine with points here; unlike the Datamine and
-            ' Surpac writers, this loop does not skip missing ones.
+            ' Markers with no MarkerLine or no points are skipped, as in the Datamine and
+            ' Surpac writers, but still counted so the file is written.
+            If marker_temp.MarkerLine Is Nothing OrElse marker_temp.MarkerLine.points Is Nothing OrElse marker_temp.MarkerLine.points.Count = 0 Then
+                counter += 1
+                Continue For
+            End If
             For Each pt In marker_temp.MarkerLine.points
 
                 new_point_list.Add(New Point3D(pt.x, pt.y, pt.z, ""))
