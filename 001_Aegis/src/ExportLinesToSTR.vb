@@ -43,11 +43,11 @@ Private Function CreateResultsClass(nme As String, metric As Boolean) As SurpacS
                 Dim description As String = String.Empty
                 If ln.Tag IsNot Nothing And TypeOf ln.Tag Is Dictionary(Of String, String) Then
                     Dim ring_dict = DirectCast(ln.Tag, Dictionary(Of String, String))
-                    If ring_dict.ContainsKey(weight) Then
-                        weight = ring_dict(weight)
+                    If ring_dict.ContainsKey(ExportLinesBaseClass.RING_NAME) Then
+                        weight = ring_dict(ExportLinesBaseClass.RING_NAME)
                     End If
-                    If ring_dict.ContainsKey(description) Then
-                        description = ring_dict(description)
+                    If ring_dict.ContainsKey(ExportLinesBaseClass.STOPE_NAME) Then
+                        description = ring_dict(ExportLinesBaseClass.STOPE_NAME)
                     End If
                 End If
                 ' The last two string fields are always written empty.
