@@ -106,6 +106,7 @@ Public Class ExportMeshes
         End If
 
         Me.Cursor = Cursors.WaitCursor
+        Try
 
         'get the extension on the mesh
         'and export according to the extension
@@ -166,7 +167,9 @@ Public Class ExportMeshes
 
         End If
 
+        Finally
         Me.Cursor = Cursors.Default
+        End Try
     End Sub
 
     Private Function GetExportFileName(ByVal title As String, ByVal filePrefix As String, ByVal defaultPathName As String) As String
