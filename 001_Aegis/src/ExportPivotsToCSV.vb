@@ -45,7 +45,7 @@ Public Class ExportPivotsToCSV
 
     Private Sub WriteToStream(str As Stream, is_metric As Boolean)
 
-        Dim length_converter As LengthConverter = New LengthConverter(Length.Unit.METER, Length.Unit.D_INCH)
+        Dim length_converter As LengthConverter = New LengthConverter(Length.Unit.METER, Length.Unit.FOOT)
 
         ' Disposing this writer also closes the stream, including one passed in by the caller.
         Using sw = New StreamWriter(str)
