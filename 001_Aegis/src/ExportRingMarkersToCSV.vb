@@ -24,7 +24,7 @@ Public Class ExportRingMarkersToCSV
 
         If _RingMarkers IsNot Nothing AndAlso _RingMarkers.Count > 0 Then
 
-            Dim length_converter As LengthConverter = New LengthConverter(Length.Unit.METER, Length.Unit.D_INCH)
+            Dim length_converter As LengthConverter = New LengthConverter(Length.Unit.METER, Length.Unit.FOOT)
 
             Using rmf = New FileStream(_file_name, FileMode.Create, FileAccess.Write), sw = New StreamWriter(rmf)
 
@@ -43,6 +43,8 @@ Public Class ExportRingMarkersToCSV
                     ' Each marker produces two rows: PIVOT from the first point of its marker line
                     ' and HINGE from the last point.
                     For Each ring_pivot In _RingMarkers
+
+                        If ring_pivot.MarkerLine Is Nothing Then Continue For
 
                         Dim x, y, z As Double
 
