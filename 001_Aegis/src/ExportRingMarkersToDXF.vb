@@ -34,6 +34,7 @@ Public Class ExportRingMarkersToDXF
         For markerIndex = 0 To lastIndex
             Dim marker As RingMarker = _RingMarkers(markerIndex)
             Dim points As New List(Of Point3D)
+            If marker.MarkerLine Is Nothing Then Continue For
             For Each markerPoint In marker.MarkerLine.points
                 points.Add(New Point3D(markerPoint.x, markerPoint.y, markerPoint.z, ""))
             Next
