@@ -150,8 +150,12 @@ Public Class ExportStopeToCSV
         Dim v_x_c As String = If(Not hole.Collar Is Nothing, String.Format("{0:0.000}    {1:0.000}  {2:0.000}", hole.Collar.x, hole.Collar.y, hole.Collar.z), String.Empty)
         Dim v_x_toe As String = If(Not hole.Toe Is Nothing, String.Format("{0:0.000}    {1:0.000}  {2:0.000}", hole.Toe.x, hole.Toe.y, hole.Toe.z), String.Empty)
         Dim holes_on_ring As String = String.Empty
+        Dim drill_name As Object = String.Empty
+        Dim drill_height As Object = String.Empty
 
         If Not ring.Ring.RingSet Is Nothing AndAlso Not ring.Ring.RingSet.Drill Is Nothing Then
+            drill_name = ring.Ring.RingSet.Drill.Name
+            drill_height = ring.Ring.RingSet.Drill.PivotPointHeight
             ' Rods needed to drill the hole, rounded up. For example, 14.2 / 1.8 = 7.89 gives
             ' 8. The result is written to the HoleDrillRodNumber column and left empty without
             ' a ring set or drill.
@@ -164,11 +168,11 @@ Public Class ExportStopeToCSV
         Return String.Join(_delimiter, GetRingTableRow(ring), String.Join(_delimiter, hole.Id, hole.Radius * 2, hole.length,
                    radian_to_degree_converter.ConvertToBase(hole.CalculateRotationAngle()),
                    radian_to_degree_converter.ConvertToBase(hole.CalculateTiltAngle()),
-                   v_x_str, v_x_c, hole.Collar.x, hole.Collar.y, hole.Collar.z,
-                   v_x_toe, hole.Toe.x, hole.Toe.y, hole.Toe.z, GetHoleCollarsOnRing(hole),
-                   ring.Ring.RingSet.Drill.Name,
+                   v_x_str, v_x_c, If(hole.Collar Is Nothing, String.Empty, CObj(hole.Collar.x)), If(hole.Collar Is Nothing, String.Empty, CObj(hole.Collar.y)), If(hole.Collar Is Nothing, String.Empty, CObj(hole.Collar.z)),
+                   v_x_toe, If(hole.Toe Is Nothing, String.Empty, CObj(hole.Toe.x)), If(hole.Toe Is Nothing, String.Empty, CObj(hole.Toe.y)), If(hole.Toe Is Nothing, String.Empty, CObj(hole.Toe.z)), GetHoleCollarsOnRing(hole),
+                   drill_name,
                    holes_on_ring,
-                   ring.Ring.RingSet.Drill.PivotPointHeight)) 'Will not work with LHD yet.
+                   drill_height)) 'Will not work with LHD yet.
     End Function
 
 

@@ -206,6 +206,21 @@ Namespace Aegis.ImportExport
         End Sub
 
         <Fact>
+        Public Sub StopeDataOfARingSetWithNoDrillRigYetExportedToCsv()
+            ExportingTo("stope.csv",
+                Sub(window, file)
+                    Dim ringSet As New Global.Aegis.RingSet("Stope 0", Global.Aegis.RingSet.SourceType.Generated, String.Empty, window.RingSet.ReferenceLine)
+                    window.Settings.ActiveProject.ActiveScenario.RingSets.Add(ringSet)
+                    Call New Global.Aegis.AddRingsToRingsetCommand({New Global.Aegis.RingEntity(ringSet, NewRing("R1", 0))}, ringSet).Execute()
+                    TestUIThread.Answering(window.Main, Sub(dialog) Save(dialog, "Data File", file), Sub() Run(window.Main, "ExportStopeData", ringSet, ringSet.ID))
+                    ' A banner and the headings, then a row a hole, its drill name (column 22) left empty.
+                    Dim rows = IO.File.ReadAllLines(file).Skip(2).Select(Function(l) l.Split(";"c)).ToList()
+                    Assert.Equal({"H1", "H2", "H3"}, rows.Select(Function(r) r(6)))
+                    Assert.All(rows, Sub(r) Assert.Equal("", r(21)))
+                End Sub)
+        End Sub
+
+        <Fact>
         Public Sub RingsTickedInTheUploadWizardReachTheDrillingDataService()
             ' The service's replacement on a free port of this machine, with its user and one site.
             Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
