@@ -362,7 +362,7 @@ Public Class ExtendContractHoles
                                         End If
                                     End If
                                 Else
-                                    If (holes_changed - 1) = editable_holes Then
+                                    If holes_changed = (editable_holes - 1) Then
                                         message = str_editable_1_of_2
                                     Else
                                         If (holes_changed - 1) < editable_holes Then
@@ -391,7 +391,7 @@ Public Class ExtendContractHoles
                                         End If
                                     End If
                                 Else
-                                    If (holes_changed - 1) = editable_holes Then
+                                    If holes_changed = (editable_holes - 1) Then
                                         message = str_editable_1_of_2
                                     Else
                                         If (holes_changed - 1) < editable_holes Then
