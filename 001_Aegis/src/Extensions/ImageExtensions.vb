@@ -22,8 +22,7 @@ Public Module ImageExtensions
 
         ' Copying into new Bitmaps lets both images be read as 32bpp ARGB, so images stored in
         ' different pixel formats still compare by their color values.
-        Dim b1 As New Bitmap(i1)
-        Dim b2 As New Bitmap(i2)
+        Using b1 As New Bitmap(i1), b2 As New Bitmap(i2)
         If (b1 Is Nothing) <> (b2 Is Nothing) Then Return False
         If b1.Size <> b2.Size Then Return False
 
@@ -44,6 +43,7 @@ Public Module ImageExtensions
             b1.UnlockBits(bd1)
             b2.UnlockBits(bd2)
         End Try
+        End Using
     End Function
 
     ''' <summary>
