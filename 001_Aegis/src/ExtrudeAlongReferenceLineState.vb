@@ -75,8 +75,8 @@ Public Class ExtrudeAlongReferenceLineState
     Public Overrides Sub endState()
         ' Detached every time, because a retry may have left the handler attached.
         RemoveHandler activeCADViewport.MouseUp, AddressOf handleMouseUp
-        If Not _boundary Is Nothing Then
-            ' Everything is complete so let's get rid of the offset line.
+        If Not offsetLine Is Nothing Then
+            ' The state is ending so let's get rid of the offset line.
             GlobalSettings.ActiveProject.CADPaths.Remove(offsetLine)
         End If
     End Sub
