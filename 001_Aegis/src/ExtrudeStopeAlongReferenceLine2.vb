@@ -195,7 +195,7 @@ Public Class ExtrudeStopeAlongReferenceLine2
         Else
             _viewport.WorkingPlane = Nothing
             _viewport.WorkingPlaneLocked = False
-            _viewport.WorkingPlaneLocked = True
+            _viewport.SectionView = False
             Exit Sub
         End If
 
