@@ -48,9 +48,9 @@ Partial Class FitVariationComboBox
         ' Before Initialize has built the list, this does nothing.
         If Not Me.m_BindingList Is Nothing Then
             Dim count = 0
-            ' This always touches indexes 0 to 4, so the binding list, and models when not
-            ' Nothing, must each hold at least five entries.
-            While count <= 4
+            ' This touches every index of the binding list, stopping early when models is not
+            ' Nothing and holds fewer entries.
+            While count < Me.m_BindingList.Count AndAlso (models Is Nothing OrElse count < models.Count)
                 ' When models is Nothing, every entry gets an empty name and no model, and the
                 ' control is disabled below.
                 Dim name = If(models Is Nothing, String.Empty, models.ElementAt(count).Key)
