@@ -234,8 +234,8 @@ Partial Public Class HoleRotationRoundingForm
     Private Sub PersistBlastGeomValuesToMap()
 
         _global.StringMap("NumDecimalDigits") = Me.Controller.NumDecimalDigits.ToString(System.Globalization.CultureInfo.InvariantCulture)
-        ' Units is stored by name here but read back in PersistFromApp as an Integer.
-        _global.StringMap("Units") = Me.Controller.Units.ToString()
+        ' Units is stored as its integer value, as PersistFromApp reads it back as an Integer.
+        _global.StringMap("Units") = CType(Me.Controller.Units, Integer).ToString(System.Globalization.CultureInfo.InvariantCulture)
         _global.StringMap("StartingHole") = CType(Me.Controller.StartingHole, Integer).ToString(System.Globalization.CultureInfo.InvariantCulture)
         _global.StringMap("StartRoundingFromSlot") = CType(Me.Controller.StartRoundingFromSlot, Integer).ToString()
         _global.StringMap("RoundTo") = Me.Controller.RoundTo.ToString(System.Globalization.CultureInfo.InvariantCulture)
