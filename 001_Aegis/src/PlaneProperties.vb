@@ -48,8 +48,9 @@ Public Class PlaneProperties : Inherits ChildFormSuperClass
     Public Sub tags_token_editor_ValidateToken(ByVal sender As Object, ByVal e As EventArgs) Handles tags_token_editor.Validated, tags_token_editor.RemovingToken
         ' The tag list is rebuilt from the editor each time, which keeps it an exact copy with no
         ' duplicates.
+        Dim removing = TryCast(e, DevComponents.DotNetBar.Controls.RemovingTokenEventArgs)
         _PropertyViewModel.DescriptiveTags.Clear()
-        _PropertyViewModel.DescriptiveTags.AddRange(tags_token_editor.SelectedTokens.Select(Function(t) t.Value))
+        _PropertyViewModel.DescriptiveTags.AddRange(tags_token_editor.SelectedTokens.Where(Function(t) removing Is Nothing OrElse t IsNot removing.Token).Select(Function(t) t.Value))
     End Sub
     Public Sub cancelbuttonpressed(ByVal sender As Object, ByVal e As EventArgs) Handles btn_cancel.Click
         Me.Close()

@@ -21,10 +21,11 @@ Partial Public Class PointProperties
 
     Public Sub tags_token_editor_ValidateToken(sender As Object, e As EventArgs) Handles tags_token_editor.Validated, tags_token_editor.RemovingToken
 
-        ' Rebuilt from the editor's current tokens each time rather than patched, so the list
-        ' always mirrors the editor.
+        ' Rebuilt from the editor's current tokens, less any token being removed, each time rather
+        ' than patched, so the list always mirrors the editor.
+        Dim removing = TryCast(e, RemovingTokenEventArgs)
         point_properties_view_model.DescriptiveTags.Clear()
-        point_properties_view_model.DescriptiveTags.AddRange(tags_token_editor.SelectedTokens.Select(Function(t) t.Value))
+        point_properties_view_model.DescriptiveTags.AddRange(tags_token_editor.SelectedTokens.Where(Function(t) removing Is Nothing OrElse t IsNot removing.Token).Select(Function(t) t.Value))
     End Sub
 
     Private Sub btn_ok_Click(sender As Object, e As EventArgs) Handles btn_ok.Click

@@ -27,8 +27,9 @@ Partial Public Class PolylineProperties
     ''' repeated events never pile up duplicates.
     ''' </summary>
     Public Sub tags_token_editor_ValidateToken(sender As Object, e As EventArgs) Handles tags_token_editor.Validated, tags_token_editor.RemovingToken
+        Dim removing = TryCast(e, DevComponents.DotNetBar.Controls.RemovingTokenEventArgs)
         PropertyList.DescriptiveTags.Clear()
-        PropertyList.DescriptiveTags.AddRange(tags_token_editor.SelectedTokens.Select(Function(t) t.Value))
+        PropertyList.DescriptiveTags.AddRange(tags_token_editor.SelectedTokens.Where(Function(t) removing Is Nothing OrElse t IsNot removing.Token).Select(Function(t) t.Value))
     End Sub
 
     Private Sub btn_ok_Click(sender As Object, e As EventArgs) Handles btn_ok.Click
