@@ -44,6 +44,7 @@ Partial Public Class FragmentationGraphItem_DEPRECATED
         _oreDistributionStyle = readPlotStyle(reader)
         _hostRockDistributionStyle = readPlotStyle(reader)
         _totalDistributionStyle = readPlotStyle(reader)
+        setupDistributionStyleHandlers()
     End Sub
 
     Public Overrides Sub writeToStream(outputStream As IO.Stream, saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
