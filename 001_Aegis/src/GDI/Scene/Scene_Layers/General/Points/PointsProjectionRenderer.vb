@@ -44,12 +44,14 @@ Namespace GDI.Scene.Scene_Layers.General.Points
                 stamp.Draw(g, screen_point, style.Color, CSng(style.Scale * 5.0))
 
                 'Draw The point text
-                Dim fontPoint = New Font(style.TextStyle.FontFamily, style.TextStyle.FontSize, style.TextStyle.FontStyle)
-                Dim textSize = g.MeasureString(point.Key.Name, fontPoint)
-                ' The label is centred under the point, one text height below it. For example,
-                ' 40x12 text at (100,50) starts at (80,62).
-                Dim txtptn = New PointF(screen_point.X - (textSize.Width / 2.0F), textSize.Height + screen_point.Y)
-                g.DrawString(point.Key.Name, fontPoint, New SolidBrush(style.TextStyle.TextColor), txtptn)
+                Using fontPoint = New Font(style.TextStyle.FontFamily, style.TextStyle.FontSize, style.TextStyle.FontStyle),
+                      textBrush = New SolidBrush(style.TextStyle.TextColor)
+                    Dim textSize = g.MeasureString(point.Key.Name, fontPoint)
+                    ' The label is centred under the point, one text height below it. For example,
+                    ' 40x12 text at (100,50) starts at (80,62).
+                    Dim txtptn = New PointF(screen_point.X - (textSize.Width / 2.0F), textSize.Height + screen_point.Y)
+                    g.DrawString(point.Key.Name, fontPoint, textBrush, txtptn)
+                End Using
             Next
 
         End Sub
