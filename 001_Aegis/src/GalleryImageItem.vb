@@ -144,6 +144,7 @@ Public Class GalleryImageItem
         ' The whole temporary bitmap is halved into the requested size.
         gfx.DrawImage(bmpTmp, New Rectangle(0, 0, width, height), New Rectangle(0, 0, 2 * width, 2 * height), GraphicsUnit.Pixel)
         gfx.Dispose()
+        bmpTmp.Dispose()
         Return thumb
     End Function
 End Class
