@@ -114,7 +114,7 @@ Public Class GenericFilteringColumn(Of TableField)
             OnPropertyChanged(PI_COLUMN)
         End Set
     End Property
-    Public PI_COLUMN As String
+    Public PI_COLUMN As String = "Column"
 
     Private _secFilap As SecondaryFilterApplication
 
@@ -532,7 +532,7 @@ Public Class GenericFilteringColumn(Of TableField)
     End Function
 
     Public Overloads Function GetEvents(ByVal attributes() As System.Attribute) As EventDescriptorCollection Implements ICustomTypeDescriptor.GetEvents
-        Return TypeDescriptor.GetEvents(Me, True)
+        Return TypeDescriptor.GetEvents(Me, attributes, True)
     End Function
 
     Public Overloads Function GetProperties() As PropertyDescriptorCollection Implements ICustomTypeDescriptor.GetProperties
