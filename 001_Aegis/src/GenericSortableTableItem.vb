@@ -499,12 +499,12 @@ System.Collections.Generic.List(Of TableItemRow)
                 End If
 
             Case GenericFilteringColumn(Of T).TextFilterOperations.Contains
-                If String.IsNullOrEmpty(filterString) OrElse rowStr.Contains(filterString) Then
+                If String.IsNullOrEmpty(filterString) OrElse (rowStr IsNot Nothing AndAlso rowStr.Contains(filterString)) Then
                     Return True
                 End If
 
             Case GenericFilteringColumn(Of T).TextFilterOperations.DoesNotContain
-                If String.IsNullOrEmpty(filterString) OrElse Not rowStr.Contains(filterString) Then
+                If String.IsNullOrEmpty(filterString) OrElse rowStr Is Nothing OrElse Not rowStr.Contains(filterString) Then
                     Return True
                 End If
 
