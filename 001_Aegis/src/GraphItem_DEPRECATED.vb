@@ -17,6 +17,7 @@ Public Class GraphItem_DEPRECATED
 
 #Region " Variables "
     Private _error As String
+    Private Shared ReadOnly _errorFont As New Font("Arial", 10)
 
     Private _CURRENT_VERSION As Integer
     ''' <summary>
@@ -177,7 +178,7 @@ Public Class GraphItem_DEPRECATED
         writer.Write(style.Color)
         writer.Write(style.DropShadow)
         writer.Write(style.Font)
-        writer.Write(style.Text)
+        writer.Write(If(style.Text, ""))
     End Sub
 
     ''' <summary>
@@ -227,7 +228,7 @@ Public Class GraphItem_DEPRECATED
     Public Overrides Sub Draw(ByVal g As System.Drawing.Graphics)
         ' When _error is Nothing only the border is drawn. Otherwise the item's rectangle is
         ' outlined in red and the message is drawn at its top-left corner.
-        If _error Is Nothing Then DrawBorder(g) Else g.DrawSafeRectangle(Pens.Red, New Rectangle(_location, _size)) : g.DrawString(_error, New Font("Arial", 10), Brushes.DarkRed, _location)
+        If _error Is Nothing Then DrawBorder(g) Else g.DrawSafeRectangle(Pens.Red, New Rectangle(_location, _size)) : g.DrawString(_error, _errorFont, Brushes.DarkRed, _location)
     End Sub
 
 
@@ -305,7 +306,7 @@ Public Class GraphItem_DEPRECATED
         Set(ByVal Value As Boolean)
             If _appendUnitsToLabel <> Value Then
                 _appendUnitsToLabel = Value
-                OnPropertyChanged(Y_LABEL_PROPERTY_IDENTIFIER)
+                OnPropertyChanged(APPEND_UNITS_TO_LABEL_PROPERTY_IDENTIFIER)
             End If
         End Set
     End Property
