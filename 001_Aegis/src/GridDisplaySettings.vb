@@ -285,15 +285,15 @@ Partial Public Class GridDisplaySettings
 		DefaulValue.ZAxisDisplaySettings.MajorLineStyle = New UUBase.Common.ObjectStyles.LineStyle2(Color.FromArgb(128, Color.Black), 1, System.Drawing.Drawing2D.DashStyle.Solid)
 
 		DefaulValue.ZAxisDisplaySettings.LabelTextStyle = New UUBase.Common.ObjectStyles.TextStyle With {
-		.TextFont = New Font("Ariel", 10)
+		.TextFont = New Font("Arial", 10)
 		}
 
 		DefaulValue.XAxisDisplaySettings.LabelTextStyle = New UUBase.Common.ObjectStyles.TextStyle With {
-		.TextFont = New Font("Ariel", 10)
+		.TextFont = New Font("Arial", 10)
 		}
 
 		DefaulValue.YAxisDisplaySettings.LabelTextStyle = New UUBase.Common.ObjectStyles.TextStyle With {
-		.TextFont = New Font("Ariel", 10)
+		.TextFont = New Font("Arial", 10)
 		}
 
 		DefaulValue.XAxisDisplaySettings.LabelRounding = 1
