@@ -126,6 +126,7 @@ Public Class HatchBitmapComboBox
             ElseIf (Me.SelectedItem Is Me._FromFileItem) Then
                 Dim bmp As Bitmap = HatchPatterns.FromFile()
                 Me.SetSelectedItem(bmp)
+                If bmp Is Nothing Then Return Nothing
             End If
 
             Return TryCast(Me.SelectedItem, Bitmap)
@@ -210,7 +211,7 @@ Public Class HatchBitmapComboBox
         End If
 
         If Me.AllowFromFile AndAlso Not Me.Items.Contains(Me._FromFileItem) Then
-            Me.Items.Insert(1, Me._FromFileItem)
+            Me.Items.Insert(Math.Min(1, Me.Items.Count), Me._FromFileItem)
         End If
 
         If (Me.m_HatchImages IsNot Nothing) Then
@@ -254,6 +255,7 @@ Public NotInheritable Class HatchPatterns
             Dim file As String = IO.Path.Combine(dir, String.Format("{0}.png", style))
 
             img.Save(file)
+            img.Dispose()
         Next
     End Sub
 
@@ -293,7 +295,9 @@ Public NotInheritable Class HatchPatterns
             Return Nothing
         End If
 
-        Dim bmp As Bitmap = UUBase.Common.ObjectStyles.FillStyle.ProcessHatchPattern(Color.Black, New Bitmap(file))
+        Dim src As New Bitmap(file)
+        Dim bmp As Bitmap = UUBase.Common.ObjectStyles.FillStyle.ProcessHatchPattern(Color.Black, src)
+        If bmp IsNot src Then src.Dispose()
         Dim name As String = IO.Path.GetFileName(file)
 
         ' An existing file of the same name is kept. The imported pattern is still returned
@@ -302,6 +306,7 @@ Public NotInheritable Class HatchPatterns
             Dim hatch As New Bitmap(file)
             Dim fileCopy As String = IO.Path.Combine(ProjectConstants.HatchPatternsPath, name)
             hatch.Save(fileCopy)
+            hatch.Dispose()
         End If
 
         Return bmp
