@@ -200,7 +200,7 @@ Partial Public Class HoleLayoutContextMenu
       item.SubItems.Add(explosiveItem)
 
       ' try to check the explosive of the charge
-      If selectedCharge IsNot Nothing AndAlso selectedCharge.Explosive.UniqueID = choice.ID Then
+      If selectedCharge IsNot Nothing AndAlso selectedCharge.Explosive IsNot Nothing AndAlso selectedCharge.Explosive.UniqueID = choice.ID Then
         explosiveItem.Checked = True
       End If
 
