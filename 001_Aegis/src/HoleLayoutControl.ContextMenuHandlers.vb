@@ -127,8 +127,9 @@ Partial Public Class HoleLayoutControl
         ChangeHoleDrillingParametersHandler()
     End Sub
     Private Sub ChangeHoleDrillingParametersHandler()
-        Dim form As New ChangeHoleDrillingParameters(_global)
-        form.ShowDialog(Me)
+        Using form As New ChangeHoleDrillingParameters(_global)
+            form.ShowDialog(Me)
+        End Using
     End Sub
     Private Sub HoleLayoutExtendContractHolesHandler(ByVal sender As Object, ByVal e As HoleLayoutContextMenu.HoleLayoutContextEventArgs)
         ExtendContractHolesHandler()
