@@ -302,7 +302,7 @@ Partial Public Class HoleLayoutControl
             ' drilling failure is stored on the ring entity, and the renderer is still built.
             If _ringEntity.PivotingRegion Is Nothing AndAlso _ringEntity.RingSet IsNot Nothing AndAlso _ringEntity.RingSet.DrillPlacementModule IsNot Nothing AndAlso Not _ringEntity.ContainsLockedHoles Then
                 Try
-                    _ringEntity.PivotingRegion = _ringEntity.RingSet.DrillPlacementModule.SetupDrill(_ringEntity.getPlane(), 0, 0, _ringEntity.ReferencePoint, _ringEntity.Azimuth, _ringSet.Drill.UseFixedPivots AndAlso _ringEntity.DrillingParameters.IsDrillRegionAlignedReferencePoint)
+                    _ringEntity.PivotingRegion = _ringEntity.RingSet.DrillPlacementModule.SetupDrill(_ringEntity.getPlane(), 0, 0, _ringEntity.ReferencePoint, _ringEntity.Azimuth, _ringSet.Drill IsNot Nothing AndAlso _ringSet.Drill.UseFixedPivots AndAlso _ringEntity.DrillingParameters.IsDrillRegionAlignedReferencePoint)
                 Catch ex As DrillingException
                     _ringEntity.ErrorData = ex
                 End Try
