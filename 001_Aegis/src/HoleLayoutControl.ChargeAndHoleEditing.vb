@@ -201,14 +201,11 @@ Partial Public Class HoleLayoutControl
             _ringSet.PrimingModule.PrimeCharges(New Charge() {ch_split, ch_split2}, _selectedRing.PrimingParameters)
             ch_split_to_add.Add(ch_split)
             ' Only the first piece is kept at each position; the remainder becomes the charge
-            ' cut at the next position and is added only on the final index.
-            If i = positions.Count - 1 Then
-                ch_split_to_add.Add(ch_split2)
-            Else
-                ch = ch_split2
-            End If
+            ' cut at the next position and is added after the last cut.
+            ch = ch_split2
 
         Next
+        If ch IsNot charge Then ch_split_to_add.Add(ch)
 
         ' When no position falls inside the charge the hole is left untouched. Otherwise the
         ' original charge is replaced by its pieces and the hole is re-sorted by position.
