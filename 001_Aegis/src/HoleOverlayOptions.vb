@@ -81,6 +81,7 @@ Public Class HoleOverlayOptions
     End Property
 
     Dim _HoleColor As Color
+    Private _updatingColorControls As Boolean
     Public Const PI_HOLECOLOR = "HoleColor"
     Public Property HoleColor As Color
         Get
@@ -104,8 +105,13 @@ Public Class HoleOverlayOptions
                 opacity = LineStyleNUD.MinValue
             End If
 
-            HoleColorDropdown.SelectedColor = baseColor
-            LineStyleNUD.Value = CInt(opacity)
+            _updatingColorControls = True
+            Try
+                HoleColorDropdown.SelectedColor = baseColor
+                LineStyleNUD.Value = CInt(opacity)
+            Finally
+                _updatingColorControls = False
+            End Try
 
             OnPropertyChanged("HoleColor")
         End Set
@@ -130,6 +136,7 @@ Public Class HoleOverlayOptions
 #End Region
 
     Private Sub SetClrValues()
+        If _updatingColorControls Then Return
         Dim clr As Color = HoleColorDropdown.SelectedColor
         ' Integer division truncates, so 50% gives alpha 127, not 128, and a round trip can shift
         ' alpha by one.
