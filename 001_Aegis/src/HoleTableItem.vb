@@ -323,7 +323,7 @@ Private Shared Function CompareNaturalParts(ByVal left_part As String, ByVal rig
 End Function
 
 Public Sub Dispose() Implements IDisposable.Dispose
-    _dictionary.Clear()
+    If _dictionary IsNot Nothing Then _dictionary.Clear()
     _dictionary = Nothing
 End Sub
 
@@ -430,7 +430,7 @@ Select Case _context
     Case IReportItem.ItemContext.Ring
         If _ring IsNot Nothing Then
             Dim measured_ring_entity = _ring
-            Dim list As IEnumerable(Of RingEntity) = Nothing
+            Dim list As IEnumerable(Of RingEntity) = Enumerable.Empty(Of RingEntity)()
             If _ringSet IsNot Nothing Then list = _ringSet.RingEntities
             ' When both are set, the blast's rings take the place of the ring set's.
             If _blast IsNot Nothing Then list = _blast.RingEntities
