@@ -717,7 +717,7 @@ Public Class HyperbolaChart
     <ComponentModel.DefaultValue(0)>
     Public Property YMin As Integer
         Get
-            If Double.IsNaN(Chart1.ChartAreas(0).AxisY.Maximum) Then
+            If Double.IsNaN(Chart1.ChartAreas(0).AxisY.Minimum) Then
                 Return 0
             Else
                 Return Convert.ToInt32(Chart1.ChartAreas(0).AxisY.Minimum)
@@ -1061,6 +1061,7 @@ Public Class HyperbolaChart
                 _IsPlotCurrent = False
                 ' Kept in step with BurdenDistance - AVal; BVal does not affect it.
                 _HyperbolicLength = BurdenDistance - AVal
+                SetNonPlotValues()
                 UpdatePlot()
                 OnPropertyChanged(PI_A_VAL)
             End If
@@ -1080,6 +1081,7 @@ Public Class HyperbolaChart
                 _BVal = value
                 _IsPlotCurrent = False
 
+                SetNonPlotValues()
                 UpdatePlot()
                 OnPropertyChanged(PI_B_VAL)
             End If
@@ -1099,6 +1101,7 @@ Public Class HyperbolaChart
                 _BurdenDistance = value
                 _IsPlotCurrent = False
                 _HyperbolicLength = BurdenDistance - AVal
+                SetNonPlotValues()
                 UpdatePlot()
                 OnPropertyChanged(PI_BURDEN_DISTANCE)
             End If
@@ -2375,6 +2378,7 @@ Public Class HyperbolaChart
         If e.Button = Windows.Forms.MouseButtons.Right Then
 
             Dim mnu_chart As New ContextMenuStrip()
+            AddHandler mnu_chart.Closed, Sub(s As Object, ev As ToolStripDropDownClosedEventArgs) BeginInvoke(New MethodInvoker(AddressOf mnu_chart.Dispose))
 
             Dim mnu_best_fit As ToolStripItem = mnu_chart.Items.Add(My.Resources.UI_Strings.str_Best_Fit_Image)
             mnu_best_fit.Tag = 1
