@@ -225,7 +225,7 @@ Partial Public Class HyperbolicChartOptionsForm
 
         _saved_reflected_side_envelope_limit_line = DoubleLogNonHyperbolicChartDataFitting.LineStyleReflectedFitSeries.Clone
 
-        _saved_alternative_failure_limit_line = DoubleLogNonHyperbolicChartDataFitting.LineStyleAltFitSeries
+        _saved_alternative_failure_limit_line = DoubleLogNonHyperbolicChartDataFitting.LineStyleAltFitSeries.Clone
 
         _saved_internal_projection_dcs_limit_line = DoubleLogNonHyperbolicChartDataFitting.LineStyleDCSSeries.Clone
 
