@@ -111,7 +111,7 @@ Public Class IconMappingSettings
     Public Function ContainsDuplicates() As Boolean
         Dim dupes = From m In Me.IconMappings
                     Where Not String.IsNullOrEmpty(m.ItemID)
-                    Group By GID = m.ItemID
+                    Group By GID = m.ItemID.ToUpperInvariant
                     Into Group
                     Where Group.Count > 1
         Return dupes.Count > 0
