@@ -35,7 +35,16 @@ Partial Public Class IconSettingsSection
     Private Sub _mapping_settings_ValuesLoaded(sender As Object, e As EventArgs)
         ' Reloaded settings are passed back into the grid so that it does not keep showing the
         ' old mappings.
+        RemoveHandler SvgMarkerGrid1.Controller.MappingListChanged, AddressOf onMappingValueChanged
+        RemoveHandler SvgMarkerGrid1.Controller.MappingPropertyChanged, AddressOf onMappingValueChanged
         SvgMarkerGrid1.Controller.SetupMappings(_mapping_settings.DefaultIconMapping, _mapping_settings.EmptyIconMapping, _mapping_settings.IconMappings)
+        AddHandler SvgMarkerGrid1.Controller.MappingListChanged, AddressOf onMappingValueChanged
+        AddHandler SvgMarkerGrid1.Controller.MappingPropertyChanged, AddressOf onMappingValueChanged
+    End Sub
+
+    Public Overrides Sub OnDisposeControl()
+        MyBase.OnDisposeControl()
+        RemoveHandler _mapping_settings.ValuesLoaded, AddressOf _mapping_settings_ValuesLoaded
     End Sub
 
     Private Sub onMappingValueChanged(sender As Object, e As EventArgs)
