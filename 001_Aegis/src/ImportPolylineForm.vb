@@ -13,7 +13,7 @@ Imports UU_IO.Datamine.Readers
 Imports UU_IO.Surpac.Readers
 
 Public Class ImportPolylineForm
-    Private polylineFiles As List(Of String)
+    Private polylineFiles As New List(Of String)
 
     Public Sub New(globalSettings As GlobalSettings)
         InitializeComponent()

@@ -112,6 +112,16 @@ Namespace Aegis.ImportExport
             Assert.True(paths(1).Points.Last().EffectivelyEquals(New Point3(20, 10, 5), 0.000001))
         End Sub
 
+        <Fact>
+        Public Sub OkWithNoFileChosenImportsNothing()
+            Dim settings As New Global.Aegis.GlobalSettings()
+            settings.ActiveProject = settings.CreateDefaultProject()
+            Using form As New Global.Aegis.ImportPolylineForm(settings)
+                form.GetType().GetMethod("okButton_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form, {form, EventArgs.Empty})
+            End Using
+            Assert.Empty(settings.ActiveProject.CADPaths)
+        End Sub
+
     End Class
 
 End Namespace
