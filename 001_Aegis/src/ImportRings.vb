@@ -174,13 +174,13 @@ Public Class ImportRings
         'Create a ring for each datamine ring
         For Each datamineRing As UU_IO.Datamine.DatamineRing In rings
 
-            ' createRing sets currentExplosive. Because the project explosive is filled only while
-            ' it is empty, it takes its value from the first ring.
+            ' createRing sets currentExplosive. Because the project's and the loading parameters'
+            ' explosives are filled only while empty, they take their value from the first ring.
             Dim r As UUBase.Common.Core.Ring = createRing(datamineRing)
 
-            'Make sure loading parameters are created so that explosive can be added
+            'Give the project and its loading parameters an explosive
             If settings.ActiveProject.Explosive Is Nothing Then settings.ActiveProject.Explosive = currentExplosive
-            If settings.ActiveProject.LoadingParameters Is Nothing Then settings.ActiveProject.LoadingParameters.Explosive = currentExplosive
+            If settings.ActiveProject.LoadingParameters IsNot Nothing AndAlso settings.ActiveProject.LoadingParameters.Explosive Is Nothing Then settings.ActiveProject.LoadingParameters.Explosive = currentExplosive
 
             Dim entity = CreateRingEntity(r)
             rs.RingEntities.Add(entity)
@@ -304,8 +304,8 @@ Public Class ImportRings
 
         errorList = New List(Of Tuple(Of Integer, String))
 
-        ' The Datamine extension test is case-sensitive, while the CSV test ignores case.
-        If filePath.EndsWith(ProjectConstants.Mesh_DatamineFileExtension) Then
+        ' The Datamine and CSV extension tests both ignore case.
+        If filePath.EndsWith(ProjectConstants.Mesh_DatamineFileExtension, StringComparison.InvariantCultureIgnoreCase) Then
 
             'Set Ring Reader to read Imperial Distances and convert to Metric when the file is not metric
             Dim rd As New UU_IO.Datamine.Readers.DatamineRingReader(filePath, If(isMetric, Nothing, New UUBase.Common.Math.Units.LengthConverter(UUBase.Common.Math.Units.Length.Unit.Meter, UUBase.Common.Math.Units.Length.Unit.Foot)))
@@ -324,8 +324,9 @@ Public Class ImportRings
             errorList.AddRange(rd.Errors)
         End If
 
-        ' A file that yields no rings is reported as invalid format, which ImportFile catches.
-        If output.Count = 0 Then Throw New UU_IO.Datamine.Readers.DatamineRingReader.InvalidRingFileFormatException
+        ' A file that yields no rings, or has neither extension, is reported as invalid format,
+        ' which ImportFile catches.
+        If output Is Nothing OrElse output.Count = 0 Then Throw New UU_IO.Datamine.Readers.DatamineRingReader.InvalidRingFileFormatException
         CreateNewPolylineRingsWithExplosivesForProject(IO.Path.GetFileNameWithoutExtension(filePath), output)
 
 
@@ -357,7 +358,7 @@ Public Class ImportRings
     End Function
     ''' <summary>
     ''' Each charge is cut from the hole polyline between its collar and toe values and takes the
-    ''' hole radius. Every charge name must be a key in chargeKeys.
+    ''' hole radius. A charge name missing from chargeKeys takes the current explosive.
     ''' </summary>
     Private Sub createCharges(ByRef hole As Hole, ByVal charges As IEnumerable(Of UU_IO.Datamine.DeswikCharge), ByVal chargeKeys As Dictionary(Of String, Explosive))
 
@@ -368,7 +369,9 @@ Public Class ImportRings
             Dim newPolyline As UUBase.Common.Math.Geometry.Polyline = hole.Polyline.CloneSection(chargeData.Collar, chargeData.Toe)
 
             'Create a charge
-            Dim newCharge As New UUBase.Common.Core.Charge(newPolyline, chargeKeys(chargeData.Name), hole.Radius)
+            Dim chargeExplosive As Explosive = Nothing
+            If chargeData.Name Is Nothing OrElse Not chargeKeys.TryGetValue(chargeData.Name, chargeExplosive) Then chargeExplosive = currentExplosive
+            Dim newCharge As New UUBase.Common.Core.Charge(newPolyline, chargeExplosive, hole.Radius)
 
             'Set the charges hole and add it to the hole charges collection
             newCharge.Hole = hole
