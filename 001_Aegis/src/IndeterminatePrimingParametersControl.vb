@@ -299,9 +299,12 @@ Public Class IndeterminatePrimingParametersControl
                 ' A Nothing value matches only another Nothing value.
                 If previousValue IsNot Nothing Then Return False
             Else
-                If Not insertedValue.Equals(previousValue) Then Return False
                 If TypeOf insertedValue Is List(Of Double) AndAlso TypeOf previousValue Is List(Of Double) Then
                     If Not (CType(insertedValue, List(Of Double)).SequenceEqual(CType(previousValue, List(Of Double)))) Then Return False
+                ElseIf TypeOf insertedValue Is List(Of PrimerFractionalSpacing) AndAlso TypeOf previousValue Is List(Of PrimerFractionalSpacing) Then
+                    If Not (CType(insertedValue, List(Of PrimerFractionalSpacing)).SequenceEqual(CType(previousValue, List(Of PrimerFractionalSpacing)))) Then Return False
+                ElseIf Not insertedValue.Equals(previousValue) Then
+                    Return False
                 End If
             End If
         Next
@@ -444,16 +447,19 @@ Public Class IndeterminatePrimingParametersControl
     End Sub
 
     Private Sub maxPrimerSpacingUnitNumericDisplayTextbox_Validated(sender As Object, e As EventArgs) Handles maxPrimerSpacingUnitNumericDisplayTextbox.Validated
-        ' Validated also fires when focus leaves without an edit, so the value shown, which may be
-        ' NaN, gets recorded.
+        ' Validated also fires when focus leaves without an edit, so a blank (NaN) value is not
+        ' recorded.
+        If Double.IsNaN(maxPrimerSpacingUnitNumericDisplayTextbox.Value) Then Return
         SetPendingChanges(PrimingParameters.MAX_PRIMER_SPACING_PROPERTY_IDENTIFIER, maxPrimerSpacingUnitNumericDisplayTextbox.Value)
     End Sub
 
     Private Sub distanceToEndOfChargeUnitNumericDisplayTextbox_Validated(sender As Object, e As EventArgs) Handles distanceToEndOfChargeUnitNumericDisplayTextbox.Validated
+        If Double.IsNaN(distanceToEndOfChargeUnitNumericDisplayTextbox.Value) Then Return
         SetPendingChanges(PrimingParameters.DISTANCE_TO_END_OF_CHARGE_PROPERTY_IDENTIFIER, distanceToEndOfChargeUnitNumericDisplayTextbox.Value)
     End Sub
 
     Private Sub breakthroughDistanceUnitNumericDisplayTextbox_Validated(sender As Object, e As EventArgs) Handles breakthroughDistanceUnitNumericDisplayTextbox.Validated
+        If Double.IsNaN(breakthroughDistanceUnitNumericDisplayTextbox.Value) Then Return
         SetPendingChanges(PrimingParameters.MINIMUM_DISTANCE_TO_VOID_PROPERTY_IDENTIFIER, breakthroughDistanceUnitNumericDisplayTextbox.Value)
 
     End Sub
@@ -461,6 +467,8 @@ Public Class IndeterminatePrimingParametersControl
     Private Sub FractionalSpacingTextbox_Validated(sender As Object, e As EventArgs) Handles FractionalSpacingTextbox.Validated
         ' The list returned by the helper is recorded, not the raw text.
         Dim validDistance As List(Of PrimerFractionalSpacing) = fractionalSpacingHelper.GetValidDistances()
+        ' An empty list shown for a mixed selection is not recorded.
+        If (validDistance Is Nothing OrElse validDistance.Count = 0) AndAlso _SelectedPrimingParameters IsNot Nothing AndAlso _SelectedPrimingParameters.Count > 0 AndAlso Not HasChanged(NameOf(PrimingParameters.FractionalDistances)) Then Return
         SetPendingChanges(PrimingParameters.FRACTIONAL_DISTANCES_PROPERTY_IDENTIFIER, validDistance)
     End Sub
 
