@@ -87,7 +87,7 @@ Public Class IsoSurfaceSegmentMesher
 
         ' Store values
         Dim context = SynchronizationContext.Current
-        If _cancellationTokenSource Is Nothing Then
+        If _cancellationTokenSource Is Nothing OrElse _cancellationTokenSource.IsCancellationRequested Then
             _cancellationTokenSource = New CancellationTokenSource
         End If
 
@@ -239,6 +239,9 @@ Public Class IsoSurfaceSegmentMesher
 
             RaiseEvent Completed(_sync_context, mesh, bounding_mesh)
         Catch ex As OperationCanceledException
+            _cancellationTokenSource = Nothing
+        Catch ex As Exception
+            RaiseEvent ErrorOccurred(_sync_context, ex.Message, ex)
             _cancellationTokenSource = Nothing
         End Try
     End Sub
