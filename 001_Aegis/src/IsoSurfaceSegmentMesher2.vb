@@ -78,6 +78,7 @@ Public Class IsoSurfaceSegmentMesher2
             ' the old thread cannot write them afterwards.
             _tokenSource.Cancel()
             _sliceComplThread.Join()
+            _tokenSource = Nothing
         End If
 
         Dim context As SynchronizationContext = SynchronizationContext.Current
@@ -105,6 +106,7 @@ Public Class IsoSurfaceSegmentMesher2
                 _tokenSource.Cancel()
             End If
             _sliceComplThread.Join()
+            _tokenSource = Nothing
         End If
         Dim context As SynchronizationContext = SynchronizationContext.Current
 
@@ -148,8 +150,8 @@ Public Class IsoSurfaceSegmentMesher2
         'Transform voids into coordinate system of transformed box.
         Dim voids_transformed As List(Of AegisMesh) = AegisMesh.TransformMeshCollection(_voids, segments.TransformationMatrix)
 
-        ' Beyond the inner Try, only OperationCanceledException is caught; any other exception
-        ' leaves the thread.
+        ' Beyond the inner Try, OperationCanceledException ends the run silently; any other
+        ' exception raises ErrorOccurred.
         Try
             Dim vrd As UUBase.FragmentationCalculation.VoxelRockDefinition
             Dim voxels() As Single = Nothing
@@ -283,8 +285,9 @@ Public Class IsoSurfaceSegmentMesher2
             _bounding_box = New UU_CAD.CADMesh(box, Color.Blue)
 
             Dim mshWE As UUBase.Common.Math.Geometry.Mesh
-            ' Only error meshes that are AegisMesh are kept. The list is not cleared here, so it
-            ' accumulates over runs.
+            ' Only error meshes that are AegisMesh are kept. The list is cleared here, so it
+            ' holds only this run's meshes.
+            _meshesWithErrors.Clear()
             For Each mshWE In vrd.ErrorMeshes
                 Dim aegMesh = TryCast(mshWE, AegisMesh)
                 If Not aegMesh Is Nothing Then
@@ -297,6 +300,9 @@ Public Class IsoSurfaceSegmentMesher2
 
         Catch ex As OperationCanceledException
             'The thread was killed by a cancel request.
+            _tokenSource = Nothing
+        Catch ex As Exception
+            RaiseEvent ErrorOccurred(_context, ex.Message, ex)
             _tokenSource = Nothing
         End Try
     End Sub
