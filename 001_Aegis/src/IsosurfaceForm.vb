@@ -28,6 +28,7 @@ Public Class IsosurfaceForm
     Private _hostRockVolumeBroken As Double 'that was already broken by the isosurface
     Private _potentialVolumeErrors As Boolean
     Private _breakMesh As AegisMesh
+    Private _breakMeshColor As Color
     Private _ok As Boolean
     Private _initialized As Boolean
     Private _invalidMeshes As List(Of AegisMesh)
@@ -54,6 +55,9 @@ Public Class IsosurfaceForm
         ' Snapshot of the mesh present before this window changes it; FormClosing restores it
         ' unless OK was pressed.
         _breakMesh = currentBlast.BreakMesh
+        If _breakMesh IsNot Nothing Then
+            _breakMeshColor = _breakMesh.Color
+        End If
     End Sub
 
 #Region "General Properties"
@@ -207,7 +211,7 @@ Public Class IsosurfaceForm
         ' restore the break mesh that existed before the window was opened
         If _breakMesh IsNot Nothing Then
             _blast.BreakMesh = _breakMesh
-            _blast.BreakMesh.Color = _breakMesh.Color
+            _blast.BreakMesh.Color = _breakMeshColor
             Return
         End If
 
@@ -323,7 +327,7 @@ Public Class IsosurfaceForm
                 ' values, about 16 MB.
                 narrowBand = New Single(voxelRockDefinition.XRes * voxelRockDefinition.YRes * voxelRockDefinition.ZRes - 1) {}
 
-            Catch ex As OutOfMemoryException
+            Catch ex As Exception When TypeOf ex Is OutOfMemoryException OrElse TypeOf ex Is OverflowException
 
                 ' ERROR
                 Dim resStr As Double = 1.0
@@ -450,6 +454,7 @@ Public Class IsosurfaceForm
 
             ' Posted to the UI thread because it touches controls and the blast's break mesh.
             context.Post(Sub()
+                             If cts.IsCancellationRequested Then Return
                              _cancellationTokenSource = Nothing
 
                              _blast.BreakMesh = isosurfaceMesh
