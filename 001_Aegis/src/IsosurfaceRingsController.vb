@@ -110,6 +110,7 @@ Partial Public Class IsosurfaceRingsController
 
         If ring Is Nothing Then
             isIsoSurfaceGenerating = False
+            OnVolumesGenerated()
             Return
         End If
         Dim lineSegments As New List(Of LineSegment)
@@ -130,6 +131,7 @@ Partial Public Class IsosurfaceRingsController
         Dim uiContext = System.Threading.SynchronizationContext.Current
 
         cts = New CancellationTokenSource()
+        Dim runToken As CancellationToken = cts.Token
 
         Dim meshes As New List(Of AegisMesh)
         ' Void meshes and every isosurface built so far are passed in, so each new ring is offset
@@ -146,6 +148,7 @@ Partial Public Class IsosurfaceRingsController
 
         AddHandler isosurface.Completed, Sub(ByVal ctx As SynchronizationContext, ByVal isosurface_cad_mesh As CADMesh, ByVal bounding_box_cad_mesh As CADMesh)
                                              ctx.Post(Sub()
+                                                          If runToken.IsCancellationRequested Then Return
                                                           ' Cleared before the next ring so a finished token
                                                           ' is not cancelled again.
                                                           cts = Nothing
@@ -244,6 +247,8 @@ Partial Public Class IsosurfaceRingsController
         If cts IsNot Nothing Then
             cts.Cancel()
         End If
+        ringQueue = Nothing
+        isIsoSurfaceGenerating = False
         ' Cancelling discards every mesh generated so far in the run, not only the current ring's.
         ClearGeneratedMeshes()
         OnProcessCanceled()
