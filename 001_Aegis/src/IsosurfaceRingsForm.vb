@@ -285,11 +285,6 @@ Public Class IsosurfaceRingsForm
             Exit Sub
         End If
 
-        'set progress bar
-        exportProgressBar(True)
-        Me.okButton.Enabled = False
-        ProgressBar1.Value = 0
-
         If Not UseCharges Then
             If _ringSegments Is Nothing OrElse Not _ringSegments.Any() Then
                 MessageBox.Show(String.Format(My.Resources.UI_Strings.str_Isosurface_Error_Description, My.Resources.UI_Strings.str_Holes2.ToLower()), My.Resources.UI_Strings.str_Isosurface_Error, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
@@ -299,6 +294,11 @@ Public Class IsosurfaceRingsForm
             MessageBox.Show(String.Format(My.Resources.UI_Strings.str_Isosurface_Error_Description, My.Resources.UI_Strings.str_Charges2.ToLower()), My.Resources.UI_Strings.str_Isosurface_Error, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Exit Sub
         End If
+
+        'set progress bar
+        exportProgressBar(True)
+        Me.okButton.Enabled = False
+        ProgressBar1.Value = 0
 
         ' A running generation is cancelled before a new CancellationTokenSource replaces it.
         ' Otherwise the old task would keep its own token and run on.
