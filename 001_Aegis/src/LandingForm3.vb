@@ -178,7 +178,7 @@ Public Class LandingForm3
         Else
             MessageBox.Show(Me, My.Resources.UI_Strings.str_The_selected_file_doesn_exist, My.Resources.UI_Strings.str_File_Not_Found, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             ' An entry whose file is gone is dropped from the global recent list.
-            _global.RecentDocuments.Remove(header)
+            _recentDocuments.Remove(header)
         End If
     End Sub
 
