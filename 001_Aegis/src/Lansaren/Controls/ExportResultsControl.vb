@@ -90,6 +90,7 @@ Public Class ExportResultsControl
 
         ResultsGrid.PrimaryGrid.Columns.Add(resultNumberColumn)
         ResultsGrid.PrimaryGrid.Columns.Add(messageResultColumn)
+        ResultsGrid.PrimaryGrid.Columns.Add(linkColumn)
 
     End Sub
 
