@@ -80,10 +80,14 @@ Public Class ExportSelectRingsControl
 
     Private Sub ReportComboBox_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ReportComboBox.SelectedIndexChanged
 
-        ' Index 0 is None, so picking it leaves SelectedReport unchanged.
+        ' Index 0 is None, so picking it clears SelectedReport.
         If ReportComboBox.SelectedIndex > 0 Then
 
             _controller.SelectedReport = DirectCast(DirectCast(ReportComboBox.SelectedItem, ComboBoxItem).Tag, Report)
+
+        Else
+
+            _controller.SelectedReport = Nothing
 
         End If
 
@@ -126,7 +130,11 @@ Public Class ExportSelectRingsControl
             ' text.
             SiteCombobox.Items.Add(New ComboBoxItem With {.Text = My.Resources.UI_Strings.str_None})
 
+            Dim siteCount As Integer = 0
+
             For Each sitip In _controller.Sites
+
+                siteCount += 1
 
                 Dim cbi = New ComboBoxItem With {.Text = sitip.Name, .Tag = sitip}
 
@@ -147,10 +155,12 @@ Public Class ExportSelectRingsControl
 
             End If
 
-            NoSitesAvailablePanel.Visible = SiteCombobox.Items.Count = 0
+            NoSitesAvailablePanel.Visible = siteCount = 0
 
 
-            SiteCombobox.SelectedIndex = 0
+            If SiteCombobox.SelectedIndex < 0 Then
+                SiteCombobox.SelectedIndex = 0
+            End If
 
         End If
 
