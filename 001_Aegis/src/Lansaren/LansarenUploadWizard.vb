@@ -42,13 +42,13 @@ Public Class LansarenUploadWizard
     End Sub
 
     Private Sub RingSelectRingsController_RingsSelected(sender As Object, e As EventArgs)
-        ' Next needs both a ring selection and a site id above zero.
-        LansarenWizard.NextButtonControl.Enabled = _controller.SelectRingsController.RingsAreSelected AndAlso _controller.LansarenSiteId > 0
+        ' Next needs a ring selection without duplicates and a site id above zero.
+        LansarenWizard.NextButtonControl.Enabled = _controller.SelectRingsController.RingsAreSelected AndAlso _controller.DuplicateItemsSelected = False AndAlso _controller.LansarenSiteId > 0
     End Sub
 
     Private Sub LansarenWizardPageChanged(sender As Object, e As DevComponents.DotNetBar.WizardPageChangeEventArgs) Handles LansarenWizard.WizardPageChanged
         If e.NewPage Is LansarenWizardExportPage Then
-            LansarenWizard.NextButtonControl.Enabled = _controller.Sites.Any AndAlso _controller.SelectRingsController.RingsAreSelected
+            LansarenWizard.NextButtonControl.Enabled = _controller.Sites.Any AndAlso _controller.SelectRingsController.RingsAreSelected AndAlso _controller.DuplicateItemsSelected = False
         End If
         If e.NewPage Is LansarenWizardResultsPage Then
             ' Shown on arrival because the upload is already running once the page changes;
