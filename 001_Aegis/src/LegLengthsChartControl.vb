@@ -50,11 +50,11 @@ Partial Public Class LegLengthsChartControl
                 RemoveHandler _Rows.AddingNew, AddressOf RowBindingList_OnAddingNew
             End If
             _Rows = value
-            _Rows.RaiseListChangedEvents = True
+            If _Rows IsNot Nothing Then _Rows.RaiseListChangedEvents = True
             Me.PrimaryGrid.DataSource = _Rows
             ' The manager is looked up for the same object as DataSource, so it tracks position in
             ' this list.
-            BindingManager = Me.BindingContext(Me.PrimaryGrid.DataSource)
+            BindingManager = If(_Rows IsNot Nothing, Me.BindingContext(Me.PrimaryGrid.DataSource), Nothing)
             Me.Update()
             If _Rows IsNot Nothing Then
                 AddHandler _Rows.AddingNew, AddressOf RowBindingList_OnAddingNew
