@@ -301,7 +301,9 @@ Public Class LegendForm
         Dim tableItem As New LegendTableItem With {.Legend = _Legend}
         ' The table item is measured before it goes into the gallery item that builds the
         ' thumbnail and preview.
-        tableItem.Measure(Me.CreateGraphics())
+        Using g As Graphics = Me.CreateGraphics()
+            tableItem.Measure(g)
+        End Using
         Dim galleryItem As New GalleryImageItem(New IReportItem() {tableItem}, "", "")
         _Legend.Thumbnail = galleryItem.ThumbNail
         _Legend.LargePreview = galleryItem.Preview
