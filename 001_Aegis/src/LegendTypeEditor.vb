@@ -31,6 +31,8 @@ Public Class LegendTypeEditor
                     Dim edcell As TextBoxDropDown = TryCast(node.Cells(1).HostedControl, TextBoxDropDown)
                     If edcell IsNot Nothing Then
                         mlselector = New LegendSelector(DirectCast(value, Legend), edcell, node, proj.GlobalSettings.Legends)
+                    Else
+                        mlselector = Nothing
                     End If
 
                     If mlselector IsNot Nothing Then
