@@ -101,13 +101,13 @@ Namespace Licensing.Managers
                     End If
                 Next
             Else
-                ' With no exceptions, a present dongle gets the "found but doesn't" message, then
-                ' a different dongle gets the "not the" message. Otherwise the "unable to find"
+                ' With no exceptions, a different dongle gets the "not the" message, then
+                ' a present dongle gets the "found but doesn't" message. Otherwise the "unable to find"
                 ' message stays.
-                If Me.mAegisDongleKeyState IsNot Nothing AndAlso Me.mAegisDongleKeyState.IsDonglePresent Then
-                    message = My.Resources.UI_Strings.str_USB_dongle_was_found_but_it_doesn
-                ElseIf is_different_dongle Then
+                If is_different_dongle Then
                     message = My.Resources.UI_Strings.str_USB_dongle_was_found_but_it_is_not_the
+                ElseIf Me.mAegisDongleKeyState IsNot Nothing AndAlso Me.mAegisDongleKeyState.IsDonglePresent Then
+                    message = My.Resources.UI_Strings.str_USB_dongle_was_found_but_it_doesn
                 End If
             End If
 
@@ -279,7 +279,7 @@ Namespace Licensing.Managers
             End If
 
             If e_rwc.Error IsNot Nothing Then
-                Log.Debug($"An error occured while checking for the dongle: {e_rwc.ToString}")
+                Log.Debug($"An error occured while checking for the dongle: {e_rwc.Error.ToString}")
                 RaiseEvent AegisLicenseIssueOccured(Me, New EventArgs)
                 Exit Sub
             End If
