@@ -241,7 +241,7 @@ Partial Public Class LightProjectTree
 				End If
 				' With collapsing on, every scenario whose node text differs from the active
 				' scenario's ID is collapsed. With no active scenario, nothing is collapsed.
-				If project.ActiveScenario IsNot Nothing AndAlso CollapseNonActiveScenariosAndStopes AndAlso String.Compare(project.ActiveScenario.ID, scenarioNode.Text) <> 0 Then
+				If scenarioNode IsNot Nothing AndAlso project.ActiveScenario IsNot Nothing AndAlso CollapseNonActiveScenariosAndStopes AndAlso String.Compare(project.ActiveScenario.ID, scenarioNode.Text) <> 0 Then
 					scenarioNode.Collapse()
 				End If
 			Next
@@ -262,7 +262,7 @@ Partial Public Class LightProjectTree
 				End If
 				' With collapsing on, every stope whose node text differs from the active ring
 				' set's ID is collapsed. With no active ring set, nothing is collapsed.
-				If scenario.ActiveRingSet IsNot Nothing AndAlso CollapseNonActiveScenariosAndStopes AndAlso String.Compare(scenario.ActiveRingSet.ID, stopeNode.Text) <> 0 Then
+				If stopeNode IsNot Nothing AndAlso scenario.ActiveRingSet IsNot Nothing AndAlso CollapseNonActiveScenariosAndStopes AndAlso String.Compare(scenario.ActiveRingSet.ID, stopeNode.Text) <> 0 Then
 					stopeNode.Collapse()
 				End If
 			Next
