@@ -13,6 +13,9 @@ Public Class LightTableOptions2
     ''' </summary>
     Private lightTableSetting As LightTableSettings
 
+    Private subscribedScenario As Scenario
+    Private subscribedRingSet As RingSet
+
     ''' <summary>
     ''' These names are compared with PropertyChangedEventArgs.PropertyName. They must match exactly
     ''' the names raised by the project, scenario and ring set, or the labels stop following the
@@ -65,10 +68,12 @@ Public Class LightTableOptions2
         AddHandler _global.ActiveProject.PropertyChanged, AddressOf ActiveProject_PropertyChanged
 
         With Me
+            subscribedScenario = .ActiveScenario
             If .ActiveScenario IsNot Nothing Then
                 AddHandler .ActiveScenario.PropertyChanged, AddressOf ActiveScenario_PropertyChanged
             End If
 
+            subscribedRingSet = .ActiveRingSet
             If .ActiveRingSet IsNot Nothing Then
                 AddHandler .ActiveRingSet.PropertyChanged, AddressOf ActiveRingSet_PropertyChanged
             End If
@@ -129,7 +134,7 @@ Public Class LightTableOptions2
     ''' </summary>
     Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
         If keyData = (Keys.Control Or Keys.U) Then
-            lightTableSetting.LightTableRingsAheadLineStyle.Thickness = 5
+            _global.Theme.LightTableProperties.LightTableRingsAheadLineStyle.Thickness = 5
         End If
         Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
@@ -166,9 +171,15 @@ Public Class LightTableOptions2
     ''' </summary>
     Private Sub ActiveProject_PropertyChanged(sender As Object, e As PropertyChangedEventArgs)
         If e.PropertyName = PI_ACTIVE_SCENARIO Then
+            If subscribedScenario IsNot Nothing Then
+                RemoveHandler subscribedScenario.PropertyChanged, AddressOf ActiveScenario_PropertyChanged
+            End If
+            subscribedScenario = ActiveScenario
             If ActiveScenario IsNot Nothing Then
                 AddHandler ActiveScenario.PropertyChanged, AddressOf ActiveScenario_PropertyChanged
             End If
+            SubscribeActiveRingSet()
+            UpdateRingLabels()
         End If
     End Sub
 
@@ -177,9 +188,18 @@ Public Class LightTableOptions2
     ''' </summary>
     Private Sub ActiveScenario_PropertyChanged(sender As Object, e As PropertyChangedEventArgs)
         If e.PropertyName = PI_ACTIVE_RING_SET Then
-            If ActiveRingSet IsNot Nothing Then
-                AddHandler ActiveRingSet.PropertyChanged, AddressOf ActiveRingSet_PropertyChanged
-            End If
+            SubscribeActiveRingSet()
+            UpdateRingLabels()
+        End If
+    End Sub
+
+    Private Sub SubscribeActiveRingSet()
+        If subscribedRingSet IsNot Nothing Then
+            RemoveHandler subscribedRingSet.PropertyChanged, AddressOf ActiveRingSet_PropertyChanged
+        End If
+        subscribedRingSet = ActiveRingSet
+        If subscribedRingSet IsNot Nothing Then
+            AddHandler subscribedRingSet.PropertyChanged, AddressOf ActiveRingSet_PropertyChanged
         End If
     End Sub
 
