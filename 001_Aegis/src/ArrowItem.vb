@@ -54,7 +54,7 @@ Public Class ArrowItem
     ''' <summary>
     ''' PropertyIdentifier for LockedLocation
     ''' </summary>
-    Public Const PI_LOCKED As String = "Locked"
+    Public Const PI_LOCKED As String = "LockedLocation"
 
     ''' <summary>
     ''' PropertyIdentifier for Location

@@ -34,7 +34,7 @@ Public MustInherit Class BorderReportItem
 
 #Region " Locked Location Property "
 
-    Public Const PI_LOCKED As String = "Locked"
+    Public Const PI_LOCKED As String = "LockedLocation"
 
     Protected _locked As Boolean
 

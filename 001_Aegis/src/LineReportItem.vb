@@ -47,7 +47,7 @@ Public Class LineReportItem
 
 #Region "Public Fields"
 
-    Public Const PI_LOCKED As String = "Locked"
+    Public Const PI_LOCKED As String = "LockedLocation"
     Protected _locked As Boolean
     Public Const PI_ITEM_NAME As String = "ItemName"
 
@@ -263,9 +263,13 @@ Public Class LineReportItem
         ' the Graphics as it was.
         Dim clip As Region
         clip = g.Clip
-        g.SetClip(clipRect)
-        Draw(g)
-        g.Clip = clip
+        Try
+            g.SetClip(clipRect)
+            Draw(g)
+        Finally
+            g.Clip = clip
+            clip.Dispose()
+        End Try
     End Sub
 
     Public Overridable Sub Draw(g As Graphics) Implements IReportItem.Draw
