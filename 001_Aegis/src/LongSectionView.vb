@@ -410,8 +410,6 @@ Public Class LongSectionView
         _propertySettingsList.Add(New PropertySettings("RelativeOffset") With {.DisplayName = My.Resources.UI_Strings.str_Relative_Offset, .Description = My.Resources.UI_Strings.str_An_offset_relative_to_the_long_section, .Category = My.Resources.UI_Strings.str_Long_Section_View_Properties})
         _propertySettingsList.Add(New PropertySettings("ShowHoles") With {.DisplayName = My.Resources.UI_Strings.str_Show_Holes, .Description = My.Resources.UI_Strings.str_Display_circles_representing_the, .Category = My.Resources.UI_Strings.str_Holes2})
 
-        MyBase.buildPropertySettingsList()
-
         _propertySettingsList.Add(New PropertySettings("ShowHoleLabels") With {.DisplayName = My.Resources.UI_Strings.str_Show_Hole_Labels, .Description = My.Resources.UI_Strings.str_Display_the_name_associated_with_each, .Category = My.Resources.UI_Strings.str_Holes2})
         _propertySettingsList.Add(New PropertySettings("HoleLabelFont") With {.DisplayName = My.Resources.UI_Strings.str_Hole_Label_Font, .Description = My.Resources.UI_Strings.str_The_font_used_in_displaying_the_hole, .Category = My.Resources.UI_Strings.str_Holes2})
         _propertySettingsList.Add(New PropertySettings("HoleLabelColor") With {.DisplayName = My.Resources.UI_Strings.str_Hole_Label_Font_Color, .Description = My.Resources.UI_Strings.str_The_color_used_to_draw_the_hole_labels, .Category = My.Resources.UI_Strings.str_Holes2})
@@ -687,13 +685,14 @@ Public Class LongSectionView
                 sv.ShowHoleIntersections = _showHoles
                 sv.ShowHoleLabels = _ShowHoleLabels
                 sv.HoleLabelColor = _HoleLabelColor
-                sv.HoleLabelFont = _HoleLabelFont
+                sv.HoleLabelFont = If(_HoleLabelFont Is Nothing, Nothing, ScaledHoleLabelFont())
 
                 sv.ShowHoleCollars = _ShowHoleCollars
                 sv.HoleCollarColor = _HoleCollarColor
                 sv.ShowHoleToes = _ShowHoleToes
                 sv.HoleToeColor = _HoleToeColor
 
+                sv.MinimumHoleSize = _minimumHoleSize
                 sv.ArrowHeadSize = _arrowHeadSize
                 sv.ArrowLength = _arrowLength
 
