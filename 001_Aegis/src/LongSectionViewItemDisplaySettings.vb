@@ -155,14 +155,14 @@ Public Class LongSectionViewItemDisplaySettings
             ' Each sub-setting is set from its own Clone result rather than the shared instance.
             .RingMarkerLineSettings = RingMarkerLineSettings.Clone
             .GridSettings = GridSettings.Clone
-            .AdjacentRingSettings = AdjacentRingSettings.Clone
-            .WireframeRenderSettings = WireframeRenderSettings.Clone
+            .AdjacentRingSettings = AdjacentRingSettings?.Clone
+            .WireframeRenderSettings = WireframeRenderSettings?.Clone
 
             'Polyline Render Settings'
-            .PolylineRenderSettings = PolylineRenderSettings.Clone
+            .PolylineRenderSettings = PolylineRenderSettings?.Clone
 
             'Annotated Point Display Settings'
-            .AnnotatedPointDisplaySettings = AnnotatedPointDisplaySettings.Clone
+            .AnnotatedPointDisplaySettings = AnnotatedPointDisplaySettings?.Clone
         End With
         Return cp
     End Function
@@ -181,7 +181,8 @@ Public Class LongSectionViewItemDisplaySettings
 
     ''' <summary>
     ''' Values are loaded into the existing sub-setting instances rather than replacing them, so
-    ''' references already handed out keep pointing at the live settings.
+    ''' references already handed out keep pointing at the live settings. A sub-setting that is
+    ''' still Nothing is set from a copy of the source's instance.
     ''' </summary>
     Public Sub Load(item As IBindableObject) Implements IBindableObject.Load
         Dim p = TryCast(item, LongSectionViewItemDisplaySettings)
@@ -195,11 +196,11 @@ Public Class LongSectionViewItemDisplaySettings
         ' Only the adjacent ring load is skipped when the source has none; the jump lands on the
         ' wireframe load, so the remaining settings are still copied.
         If p.AdjacentRingSettings Is Nothing Then GoTo sao
-        AdjacentRingSettings.Load(p.AdjacentRingSettings)
+        If AdjacentRingSettings Is Nothing Then AdjacentRingSettings = p.AdjacentRingSettings.Clone Else AdjacentRingSettings.Load(p.AdjacentRingSettings)
 sao:
-        WireframeRenderSettings.Load(p.WireframeRenderSettings)
-        PolylineRenderSettings.Load(p.PolylineRenderSettings)
-        AnnotatedPointDisplaySettings.Load(p.AnnotatedPointDisplaySettings)
+        If WireframeRenderSettings Is Nothing Then WireframeRenderSettings = p.WireframeRenderSettings?.Clone Else WireframeRenderSettings.Load(p.WireframeRenderSettings)
+        If PolylineRenderSettings Is Nothing Then PolylineRenderSettings = p.PolylineRenderSettings?.Clone Else PolylineRenderSettings.Load(p.PolylineRenderSettings)
+        If AnnotatedPointDisplaySettings Is Nothing Then AnnotatedPointDisplaySettings = p.AnnotatedPointDisplaySettings?.Clone Else AnnotatedPointDisplaySettings.Load(p.AnnotatedPointDisplaySettings)
     End Sub
 
 #End Region
