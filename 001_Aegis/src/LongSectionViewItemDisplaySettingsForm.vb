@@ -51,7 +51,7 @@ Partial Public Class LongSectionViewItemDisplaySettingsForm
 
             ' Overwrite the stored defaults with the values of a newly constructed settings
             ' object.
-            GlobalSettings.DefaultObjectSettings.Reports.LongSectionViewItemDisplaySettings.Load(New LongSectionViewDisplaySettings())
+            GlobalSettings.DefaultObjectSettings.Reports.LongSectionViewItemDisplaySettings.Load(New LongSectionViewItemDisplaySettings())
 
             ' Must run after the reset above, so the dialog picks up the cleared defaults rather
             ' than the old ones.
