@@ -40,7 +40,7 @@ Partial Public Class Main
             ' Blast break-mesh brightness is reset only when the project has at least one CAD
             ' mesh, because this loop sits inside that check.
             If Me.myu.ActiveProject IsNot Nothing AndAlso Me.myu.ActiveProject.CADMeshes IsNot Nothing AndAlso Me.myu.ActiveProject.CADMeshes.Count > 0 Then
-                For Each m In Me.myu.ActiveProject.CADMeshes.Where(Function(l As CADMesh) Not l.Selected = True).ToList()
+                For Each m In Me.myu.ActiveProject.CADMeshes.Where(Function(l As CADMesh) l.Selected = True).ToList()
                     CType(m, AegisMesh).Selected = False
                 Next
 
