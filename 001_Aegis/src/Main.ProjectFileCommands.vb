@@ -380,6 +380,7 @@ Partial Public Class Main
 
       _GlobalSettings.ActiveProject = _GlobalSettings.CreateDefaultProject()
       _GlobalSettings.ActiveProject.Header.Description = ""
+      _GlobalSettings.ActiveProject.Header.Location = String.Empty
 
       CadViewport.Invalidate()
       Ribbon1.SelectedRibbonTabItem = WireframesRibbonTabItem
