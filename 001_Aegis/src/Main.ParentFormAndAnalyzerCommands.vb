@@ -218,12 +218,19 @@ Partial Public Class Main
             End If
         End If
 
+        Dim previous_costs = Me._local_settings.ActiveProject.ActiveScenario.CostsApplied
         If Me._local_settings.ActiveProject.ActiveScenario.CostsApplied IsNot Nothing Then
             Me._local_settings.ActiveProject.ActiveScenario.CostsApplied = Nothing
         End If
 
         Dim csv As New CostModelSelector(Me._local_settings)
         csv.ShowDialog(Me)
+
+        ' If the selector applied no model, the previously applied model is put back.
+        If Me._local_settings.ActiveProject.ActiveScenario.CostsApplied Is Nothing Then
+            Me._local_settings.ActiveProject.ActiveScenario.CostsApplied = previous_costs
+            Exit Sub
+        End If
 
         ' The costs form opens only if the selector applied a model.
         If Me._local_settings.ActiveProject.ActiveScenario.CostsApplied IsNot Nothing Then
