@@ -139,9 +139,19 @@ Partial Public Class Main
                 legendComboBox.SelectedItem = Nothing
                 ClearSelectedLegendButton.Visible = False
             Else
-                Dim ci As New ComboItem(_activeLegend.Id)
+                Dim ci As ComboItem = Nothing
+                For Each o As Object In legendComboBox.Items
+                    Dim existing As ComboItem = TryCast(o, ComboItem)
+                    If existing IsNot Nothing AndAlso existing.Tag Is Nothing AndAlso existing.Text = _activeLegend.Id Then
+                        ci = existing
+                        Exit For
+                    End If
+                Next
 
-                legendComboBox.Items.Add(ci)
+                If ci Is Nothing Then
+                    ci = New ComboItem(_activeLegend.Id)
+                    legendComboBox.Items.Add(ci)
+                End If
                 legendComboBox.SelectedItem = ci
 
                 ' Picking a legend always switches off the grade-field display.
