@@ -125,7 +125,7 @@ Partial Public Class Main
             .SetSuperTooltip(MeshMergeButton, Main.NotesToolTipCreator(My.Resources.UI_Strings.str_Wireframe_Merge, My.Resources.UI_Strings.str_Attempt_to_merge_two_separate, isReadOnly, MeshMergeButton))
             MineDatabaseButton.Tooltip = NotesToolTipTextCreator(My.Resources.UI_Strings.str_Manage_Mine_Specific_Data, isReadOnly, MineDatabaseButton)
             .SetSuperTooltip(newPolylineButton, Main.NotesToolTipCreator(My.Resources.UI_Strings.str_Add_Polyline, My.Resources.UI_Strings.str_Add_generic_line_to_the_view, isReadOnly, newPolylineButton))
-            .SetSuperTooltip(OreFragmentationCostButton, Main.NotesToolTipCreator(My.Resources.UI_Strings.str_Set_Desired_Ore_Fragmentation, My.Resources.UI_Strings.str_Set_Ore_Fragmentation_Costs, isReadOnly, OreFragmentationButton))
+            .SetSuperTooltip(OreFragmentationCostButton, Main.NotesToolTipCreator(My.Resources.UI_Strings.str_Set_Desired_Ore_Fragmentation, My.Resources.UI_Strings.str_Set_Ore_Fragmentation_Costs, isReadOnly, OreFragmentationCostButton))
             .SetSuperTooltip(PlaceReferenceLineButton, Main.NotesToolTipCreator(My.Resources.UI_Strings.str_Place_Reference_Line, My.Resources.UI_Strings.str_Place_reference_line_within_the_drift, isReadOnly, PlaceReferenceLineButton))
             PrimerDatamanagementButton.Tooltip = NotesToolTipTextCreator(My.Resources.UI_Strings.str_Manage_Primer_Specific_Data, isReadOnly, PrimerDatamanagementButton)
             .SetSuperTooltip(primerParameters2Button, Main.NotesToolTipCreator(My.Resources.UI_Strings.str_Apply_Primer_Rules, My.Resources.UI_Strings.str_Apply_automatic_primer_rules_to_the, isReadOnly, primerParameters2Button))
