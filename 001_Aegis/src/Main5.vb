@@ -152,8 +152,8 @@ Partial Public Class Main
                 SuperTooltip1.SetSuperTooltip(btn_scenario_costs, NotesToolTipCreator(setuptypestr(AnalyzerOptions.ScenarioCostsTooltipTitle, Not IsLicensingTabCategory, btn_scenario_costs), AnalyzerOptions.ScenarioCostsTooltipText, AnalyzerOptions.ScenarioCostsImage, False, Nothing))
 
             Case "AdvancedIsosurfaceButtonImage"
-
-                ' This case refreshes only the tooltip. The button image is not assigned here.
+                btn_analyzer_advanced_isosurface.Image = AnalyzerOptions.AdvancedIsosurfaceButtonImage
+                ' This case assigns the button image and refreshes the tooltip.
                 SuperTooltip1.SetSuperTooltip(btn_analyzer_advanced_isosurface, NotesToolTipCreator(setuptypestr(AnalyzerOptions.AdvancedIsosurfaceButtonTooltipTitle, Not IsLicensingTabCategory, btn_analyzer_advanced_isosurface), AnalyzerOptions.AdvancedIsosurfaceButtonTooltipText, AnalyzerOptions.AdvancedIsosurfaceButtonImage, False, Nothing))
 
             Case "BreakButtonImage"
