@@ -78,7 +78,9 @@ Public Class ManageSavedRingSetSettingsForm
         With lv_controllers
             'ImageList
 
+            Dim oldStateImages As ImageList = .StateImageList
             .StateImageList = New ImageList
+            If oldStateImages IsNot Nothing Then oldStateImages.Dispose()
             ' Image order is fixed by RestorationState: 0 blank, 1 check, 2 delete.
             .StateImageList.Images.AddRange(New Image() {My.Resources.blank_16x16, My.Resources.check_16x16, My.Resources.delete_16x16})
 
