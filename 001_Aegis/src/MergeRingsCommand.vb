@@ -118,7 +118,7 @@ Public Class MergeRingsCommand
             _ringset.RingEntities.Remove(_mergedRing)
 
             If Not _keepACopyOfRings Then
-                For Each re In _merging
+                For Each re In _merging.OrderBy(Function(r) _ringPositions(r))
                     ' Positions come from InternalBackup, so undo depends on the backup having run
                     ' before execute.
                     Dim previndex = _ringPositions(re)
@@ -127,7 +127,7 @@ Public Class MergeRingsCommand
             End If
             _ringset.SelectedRing = _previousActiveRing
         Catch e As Exception
-            Throw New Exception("Unknown error occurred while undoing (Merge Rings)")
+            Throw New Exception("Unknown error occurred while undoing (Merge Rings)", e)
         End Try
 
     End Sub

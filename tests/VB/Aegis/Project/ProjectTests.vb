@@ -77,6 +77,20 @@ Namespace Aegis.Project
         End Sub
 
         <Fact>
+        Public Sub RingsMergedOutOfOrderGoBackToTheirPlacesOnUndo()
+            Dim ringSet As Global.Aegis.RingSet = Nothing
+            NewProjectWithRingSet(ringSet)
+            Dim third As New Global.Aegis.RingEntity(ringSet, NewRing("R3", 6))
+            ringSet.RingEntities.Add(third)
+            Dim first = ringSet.RingEntities(0)
+
+            Dim merge As New Global.Aegis.MergeRingsCommand(ringSet, {third, first}, first, "R13", False)
+            merge.Execute()
+            merge.Undo()
+            Assert.Equal({"R1", "R2", "R3"}, ringSet.RingEntities.Select(Function(re) re.Ring.ID))
+        End Sub
+
+        <Fact>
         Public Sub ChargeAddedToAHoleIsUndoneAndRedone()
             Dim ringSet As Global.Aegis.RingSet = Nothing
             NewProjectWithRingSet(ringSet)
