@@ -143,8 +143,10 @@ Public Class MergeRingsFormViewModel
       Return
     End If
 
-    ' Every prompt comes before RevertCommand, so declining any of them leaves the previous merge,
-    ' if any, in place.
+    ' Undo any earlier merge and its deletions first, so a re-run with new parameters starts from
+    ' the original rings, blasts and reports, and the lists below are read from that state.
+    RevertCommand()
+
     blasts = GetConflictingBlasts()
     If blasts.Any() Then
       If CustomMessageBox.ShowCustomButtonAndCancel(parent, My.Resources.UI_Strings.str_CopySourceRings, My.Resources.UI_Strings.str_TheSelectedRingsBelongToOneO, My.Resources.UI_Strings.str_Delete_Blast_s, Function() New CustomActionResult(True, ButtonPressed.Yes), MessageType.Info).Result <> ButtonPressed.Yes Then
@@ -158,10 +160,6 @@ Public Class MergeRingsFormViewModel
         Return
       End If
     End If
-
-    ' Undo any earlier merge and its deletions first, so a re-run with new parameters starts from
-    ' the original rings, blasts and reports.
-    RevertCommand()
 
     If blasts.Any() Then
       _blastDeleteCommand = New DeleteBlastCommand(_parentRingSet.Scenario, blasts, project)
@@ -185,14 +183,17 @@ Public Class MergeRingsFormViewModel
   Public Sub RevertCommand()
     If _mergeCommand IsNot Nothing Then
       _mergeCommand.Undo()
+      _mergeCommand = Nothing
     End If
 
     If _blastDeleteCommand IsNot Nothing Then
       _blastDeleteCommand.Undo()
+      _blastDeleteCommand = Nothing
     End If
 
     If _removeReportsCommand IsNot Nothing Then
       _removeReportsCommand.Undo()
+      _removeReportsCommand = Nothing
     End If
   End Sub
 
