@@ -197,9 +197,9 @@ Public Class MeshFieldForm2
             Return _volume
         End Get
         Set(value As Double)
-            ' The first clause lets NaN clear a held number. Otherwise the change must exceed
-            ' Epsilon.
-            If (Double.IsNaN(value) And Not Double.IsNaN(_volume)) OrElse Math.Abs(_volume - value) > Epsilon Then
+            ' The first clause lets NaN clear a held number and a number replace NaN. Otherwise
+            ' the change must exceed Epsilon.
+            If (Double.IsNaN(value) Xor Double.IsNaN(_volume)) OrElse Math.Abs(_volume - value) > Epsilon Then
                 _volume = value
                 volumeUnitNumericDisplayTextbox.Value = _volume
                 If Not Double.IsNaN(_volume) Then
@@ -459,7 +459,7 @@ Public Class MeshFieldForm2
             Application.DoEvents()
 
             'We cancel if we aren't calculating with the most recent value
-            _manualIsoCancellationToken.Cancel()
+            If _manualIsoCancellationToken IsNot Nothing Then _manualIsoCancellationToken.Cancel()
             _manualIsoThread.Join()
         End If
 
@@ -534,6 +534,7 @@ Public Class MeshFieldForm2
 
             'Show the results on the UI thread
             _SyncContext.Post(Sub()
+                                  If currentToken.IsCancellationRequested Then Return
                                   ProgressBar1.Text = My.Resources.UI_Strings.str_Complete
                                   ProgressBar1.Value = 100
                                   ' The mesh falls back to orange when the blast has no colour.
@@ -580,7 +581,10 @@ Public Class MeshFieldForm2
                                   End If
                               End Sub, Nothing)
         Catch ex As MissingWireframeException
-            _manualIsoCancellationToken.Token.ThrowIfCancellationRequested()
+            If _manualIsoCancellationToken.Token.IsCancellationRequested Then
+                _manualIsoCancellationToken = Nothing
+                Return
+            End If
             _SyncContext.Post(Sub()
                                   WarningLabel1.Message = ex.Message
                                   WarningLabel1.Image = NotificationLabel.ImageType.Errors
@@ -629,6 +633,7 @@ Public Class MeshFieldForm2
                 ' applied as MaxBoundaryValue + Epsilon because the IsoValue setter rejects the
                 ' bound itself. Cancel closes the form.
                 _SyncContext.Post(Sub()
+                                      If currentToken.IsCancellationRequested Then Return
                                       ' The largest possible tonnage is offered, with the max value as the isovalue.
                                       Dim isoSolveResults As DialogResult =
                                           (MessageBox.Show(Me,
@@ -701,6 +706,7 @@ Public Class MeshFieldForm2
                 Dim resultingIsoValue As Single = CSng(0.5 * (isoValueSliderEndpoint + isoValueLowerBoundForProgressBar))
 
                 _SyncContext.Post(Sub()
+                                      If currentToken.IsCancellationRequested Then Return
                                       _manualIsoCancellationToken = Nothing
                                       ' Setting IsoValue clears Volume and Tonnage and meshes
                                       ' through GetFieldForIsovalue. That run refills the tonnage
@@ -710,7 +716,10 @@ Public Class MeshFieldForm2
             End If
 
         Catch ex As MissingWireframeException
-            _manualIsoCancellationToken.Token.ThrowIfCancellationRequested()
+            If _manualIsoCancellationToken.Token.IsCancellationRequested Then
+                _manualIsoCancellationToken = Nothing
+                Return
+            End If
             _SyncContext.Post(Sub()
                                   WarningLabel1.Message = ex.Message
                                   WarningLabel1.Image = NotificationLabel.ImageType.Errors
@@ -750,6 +759,7 @@ Public Class MeshFieldForm2
                 ' MaxBoundaryValue because the setter rejects the bound itself. Cancel closes the
                 ' form.
                 _SyncContext.Post(Sub()
+                                      If currentToken.IsCancellationRequested Then Return
                                       ' The largest possible volume is offered, with the max value as the isovalue.
                                       Dim isoSolveResults As DialogResult =
                                           (MessageBox.Show(Me,
@@ -784,7 +794,7 @@ Public Class MeshFieldForm2
 
                     Dim makingGreaterValue As Boolean = False
 
-                    If Double.IsNaN(boolVolumes.TotalVolume) Then _
+                    If Double.IsNaN(midTonnageVolumes.TotalVolume) Then _
                         Throw New MissingWireframeException(_constraintCalculationModule.Warnings)
 
                     Dim temporaryVolume As Double = midTonnageVolumes.TotalVolume
@@ -804,6 +814,7 @@ Public Class MeshFieldForm2
                 Dim resultingIsoValue As Single = CSng(0.5 * (isoValueSliderEndpoint + isoValueLowerBoundForProgressBar))
 
                 _SyncContext.Post(Sub()
+                                      If currentToken.IsCancellationRequested Then Return
                                       _manualIsoCancellationToken = Nothing
                                       ' The found isovalue is meshed through GetFieldForIsovalue,
                                       ' which reports the actual volume.
@@ -812,7 +823,10 @@ Public Class MeshFieldForm2
             End If
 
         Catch ex As MissingWireframeException
-            _manualIsoCancellationToken.Token.ThrowIfCancellationRequested()
+            If _manualIsoCancellationToken.Token.IsCancellationRequested Then
+                _manualIsoCancellationToken = Nothing
+                Return
+            End If
             _SyncContext.Post(Sub()
                                   WarningLabel1.Message = ex.Message
                                   WarningLabel1.Image = NotificationLabel.ImageType.Errors
