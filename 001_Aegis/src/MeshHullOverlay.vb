@@ -81,7 +81,7 @@ Public Class MeshHullOverlay
 	Public Overrides Sub Draw(ByVal g As Graphics, ByVal viewport As Viewport, ByVal viewing_plane As CoordinatePlane3, ByVal base_units As Boolean)
 		' Nothing is drawn until hulls exist for this mesh. A later HullReady for it invalidates
 		' the item.
-		If Me.ScreenElement Is Nothing OrElse Me.ScreenElement.Hulls(Me.Mesh) Is Nothing Then Return
+		If Me.ScreenElement Is Nothing OrElse Me.ScreenElement.Hulls Is Nothing OrElse Me.Mesh Is Nothing OrElse Not Me.ScreenElement.Hulls.ContainsKey(Me.Mesh) OrElse Me.ScreenElement.Hulls(Me.Mesh) Is Nothing Then Return
 		For Each poly In Me.ScreenElement.Hulls(Me.Mesh)
 			BasicObjectDrawer.OutlineComplexPolygon(poly, g, viewport.Matrix, Me.GetPolygonStyle().Outline)
 		Next
