@@ -41,7 +41,7 @@ Public Class MeshProjectFieldForm
         ' The iso value must lie strictly above MaxBoundaryValue; at or below it the box is reset
         ' to the boundary plus one rounding step.
         If isoValueNumericTextBox.Value <= _global.ActiveProject.Field.MaxBoundaryValue Then
-            MessageBox.Show(Me, String.Format(My.Resources.UI_Strings.str_The_value_would_result_in_mesh_that1, isoValueNumericTextBox.Value.ToString(Global.CalteNor.Common.NumericFormats.STANDARD_DECIMAL)), Global.CalteNor.Common.NumericFormats.STANDARD_DECIMAL, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(Me, String.Format(My.Resources.UI_Strings.str_The_value_would_result_in_mesh_that1, isoValueNumericTextBox.Value.ToString(Global.CalteNor.Common.NumericFormats.STANDARD_DECIMAL)), My.Resources.UI_Strings.str_Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
             isoValueNumericTextBox.Value = isoValueNumericTextBox.RoundingProvider.Round(_global.ActiveProject.Field.MaxBoundaryValue + (isoValueNumericTextBox.RoundingProvider.RoundTo))
         End If
 
@@ -149,7 +149,7 @@ Public Class MeshProjectFieldForm
                 ' Lets the "restarting" text paint before the UI thread blocks in Join. The worker
                 ' only posts to the UI, so Join cannot deadlock on it.
                 Application.DoEvents()
-                cancellationTokenSource.Cancel()
+                If cancellationTokenSource IsNot Nothing Then cancellationTokenSource.Cancel()
                 backgroundThread.Join()
             End If
             If isoSurface IsNot Nothing Then
@@ -201,7 +201,7 @@ Public Class MeshProjectFieldForm
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles okButton.Click
         ' Invariant culture keeps the stored text parseable under any locale.
         _global.StringMap(MESH_PROJECT_FIELD_ISOVALUE) = isoValueNumericTextBox.Value.ToString(System.Globalization.CultureInfo.InvariantCulture)
-        If Not _global.ActiveProject.CADMeshes.Where(Function(m As CADMesh) TypeOf m Is AegisMesh And m IsNot isoSurface AndAlso DirectCast(m, AegisMesh).Id = Name).Count <= 0 Then
+        If Not _global.ActiveProject.CADMeshes.Where(Function(m As CADMesh) TypeOf m Is AegisMesh And m IsNot isoSurface AndAlso DirectCast(m, AegisMesh).Id = nameStromaTextbox.Text).Count <= 0 Then
             If MessageBox.Show(Me, My.Resources.UI_Strings.str_Mesh_of_that_Name_Already_Exists1, My.Resources.UI_Strings.str_Error, MessageBoxButtons.OKCancel) = Windows.Forms.DialogResult.Cancel Then
                 Exit Sub
             End If
@@ -246,6 +246,8 @@ Public Class MeshProjectFieldForm
             ' Built on the UI thread because it reads the name box and changes the project and
             ' okButton.
             synchronizationContext.Post(Sub()
+                                            ' A run cancelled before this ran is stale; a newer run owns the form.
+                                            If cancel.IsCancellationRequested Then Exit Sub
                                             ProgressBar1.StatusText = My.Resources.UI_Strings.str_Complete
                                             ProgressBar1.Value = 100
                                             isoSurface = New AegisMesh(mesh, Color.Red, nameStromaTextbox.Text, "", AegisMesh.MeshType.Unspecified)
