@@ -57,6 +57,7 @@ Public Class MeshSlice
             ' cached entries hold segments of the previous mesh, so they are all dropped before
             ' the new mesh is sliced
             outlines.Clear()
+            currentOulinesData = Nothing
             ' does nothing until Draw has set a plane
             prepareOutlinesForPlane(plane, sliceMesh)
             'update scene item content
