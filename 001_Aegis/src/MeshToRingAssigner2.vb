@@ -44,7 +44,7 @@ Partial Public Class MeshToRingAssigner2
     ''' </summary>
     ''' <value><c>true</c> if multiple assignment of meshes to one ring at the same time is allowed, otherwise <c>false</c>.</value>
     <DefaultValue(True)>
-    Public Property AllowMultipleAssignment As Boolean
+    Public Property AllowMultipleAssignment As Boolean = True
 
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
@@ -262,8 +262,8 @@ Partial Public Class MeshToRingAssigner2
 
 #Region " Tree lists "
     Private unassigned_node As UnassignedNode
-    Private _meshNodes As List(Of MeshNode)
-    Private _unassignMeshNodes As List(Of RingNode)
+    Private _meshNodes As New List(Of MeshNode)
+    Private _unassignMeshNodes As New List(Of RingNode)
 
     Private Sub UpdateRingList(ByVal rings As IEnumerable(Of RingEntity))
         ' The list is rebuilt on every change, and nodes for the previous rings are dropped.
@@ -304,8 +304,8 @@ Partial Public Class MeshToRingAssigner2
     End Sub
 
     Private Sub UpdateTrees()
-        ' Both trees are rebuilt from scratch. The ring list and the mesh list must both have been
-        ' built before this runs.
+        ' Both trees are rebuilt from scratch from the current ring list and mesh list, which start
+        ' out empty.
         tree_assigned.Nodes.Clear()
         tree_unassigned.Nodes.Clear()
 
