@@ -93,9 +93,10 @@ Partial Public Class MultiHoleSelectionControl
             If value Is Nothing Then Exit Property
             m_ring = value
             HolesGrid.PrimaryGrid.Rows.Clear()
-            ' Rows are already cleared here, but no PropertyChanged is raised for a ring without
+            ' Rows are already cleared here, and PropertyChanged is still raised for a ring without
             ' holes.
             If m_ring.Ring.Holes Is Nothing OrElse m_ring.Ring.Holes.Count = 0 Then
+                OnPropertyChanged(PI_RING)
                 Exit Property
             End If
             For Each hole As Hole In m_ring.Ring.Holes
