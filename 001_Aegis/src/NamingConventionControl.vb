@@ -29,7 +29,11 @@ Public Class NamingConventionControl
             ' property throws, and stale ones would keep editing the previous object.
             RemoveDataBindings()
             _NamingConvention = value
-            SetupDataBindings()
+            If value IsNot Nothing Then
+                SetupDataBindings()
+            Else
+                cbo_naming_convention.DataBindings.Clear()
+            End If
             OnPropertyChanged(PI_NAMINGCONVENTION)
         End Set
     End Property
