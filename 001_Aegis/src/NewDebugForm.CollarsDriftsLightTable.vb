@@ -23,7 +23,7 @@ Partial Public Class NewDebugForm
         ' option scales them. For example, 10 m becomes about 32.81 ft.
         Dim converter = New LengthConverter(Length.Unit.Meter, If(useMeters, Length.Unit.Meter, Length.Unit.Feet))
         Dim builder = New System.Text.StringBuilder()
-        builder.AppendFormat(My.Resources.UI_Strings.str_Ring_Hole_Collar_Export_Template, My.Resources.UI_Strings.str_Meters).AppendLine()
+        builder.AppendFormat(My.Resources.UI_Strings.str_Ring_Hole_Collar_Export_Template, If(useMeters, My.Resources.UI_Strings.str_Meters, My.Resources.UI_Strings.str_Feet)).AppendLine()
 
         'generate data for export
         For Each ringEntity In activeRingSet.RingEntities
