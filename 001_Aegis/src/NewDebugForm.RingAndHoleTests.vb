@@ -74,10 +74,10 @@ Partial Public Class NewDebugForm
             Next
             ' The outline chain must close: the first start point and the last end point may
             ' differ by at most 1e-7. Otherwise the export stops here, after earlier rings' files
-            ' were already written. A ring with no tunnel outlines leaves tpl empty, and tpl(0)
-            ' raises.
-            If Point3.distanceBetween(New Point3(tpl(0).X, tpl(0).Y, tpl(0).Z), New Point3(tpl(tpl.Count - 1).X, tpl(tpl.Count - 1).Y, tpl(tpl.Count - 1).Z)) > 0.0000001 Then Throw New Exception(k.agb.awqd(40076))
-            nl.Add(New UU_IO.DXF.Geometry.Polyline(k.agb.awqd(40072), tpl, True))
+            ' were already written. A ring with no tunnel outlines leaves tpl empty and gets no
+            ' outline polyline.
+            If tpl.Count > 0 AndAlso Point3.distanceBetween(New Point3(tpl(0).X, tpl(0).Y, tpl(0).Z), New Point3(tpl(tpl.Count - 1).X, tpl(tpl.Count - 1).Y, tpl(tpl.Count - 1).Z)) > 0.0000001 Then Throw New Exception(k.agb.awqd(40076))
+            If tpl.Count > 0 Then nl.Add(New UU_IO.DXF.Geometry.Polyline(k.agb.awqd(40072), tpl, True))
             ' No separator is inserted between dir and the ring name. Rings sharing a name write
             ' to the same path, and the last one wins.
             tdoc.Write(dir + r.Name + k.agb.awqd(40080), nl)
