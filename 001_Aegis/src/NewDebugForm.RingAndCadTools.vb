@@ -16,7 +16,11 @@ Partial Public Class NewDebugForm
 
     Private Sub AddTunnelOutlinePath(sender As Object, e As EventArgs)
 
-        Dim ActiveRE As RingEntity = _global.InteractionObject.ActiveRingEntity, tunnel_outlines As List(Of IREDES.Core.Line) = ActiveRE.ToIREDESRing().TunnelOutLines, edge_outlines As List(Of Point3) = New List(Of Point3)
+        Dim ActiveRE As RingEntity = _global.InteractionObject.ActiveRingEntity
+        If (ActiveRE Is Nothing) Then
+            Return
+        End If
+        Dim tunnel_outlines As List(Of IREDES.Core.Line) = ActiveRE.ToIREDESRing().TunnelOutLines, edge_outlines As List(Of Point3) = New List(Of Point3)
 
         ' Points are appended pairwise in outline order, so an end point shared with the next
         ' outline's start appears twice.
