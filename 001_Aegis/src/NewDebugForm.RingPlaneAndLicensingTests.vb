@@ -360,9 +360,9 @@ Partial Public Class NewDebugForm
     ''' Creates the output control and shows it, if it doesn't exist yet.
     ''' </summary>
     Private Sub EnsureOutputControl()
-        ' Only the first call adds the control to the panel. Other buttons clear the panel
-        ' afterwards, and then the control stays referenced but is not added back.
-        If _outputControl Is Nothing Then
+        ' The control is added whenever it is not in the panel, so it is shown again after other
+        ' buttons clear the panel.
+        If _outputControl Is Nothing OrElse Not panel_preview.Controls.Contains(_outputControl) Then
             panel_preview.Controls.Clear()
 
             If _outputControl Is Nothing Then
