@@ -124,7 +124,9 @@ Partial Public Class NewDebugForm
     Private Sub ClosePreviewForms()
         Dim previewForm As Form = Nothing
 
-        For Each obj As Object In panel_preview.Controls
+        Dim previewControls(panel_preview.Controls.Count - 1) As Control
+        panel_preview.Controls.CopyTo(previewControls, 0)
+        For Each obj As Object In previewControls
             previewForm = TryCast(obj, Form)
             If previewForm IsNot Nothing Then
                 previewForm.Close()
