@@ -315,10 +315,9 @@ Partial Public Class NewDebugForm
             For Each _hole In _ring.Ring.Holes
                 For Each _point In _hole.Polyline.Points
                     Dim _output_point = If(randomGradation, RandomPoint(_point), _point)
-                    ' Fields are not quoted, so a comma inside Comments adds a column. Numbers
-                    ' follow the current culture, not the invariant culture used by the XML
-                    ' export.
-                    _monobit_line.AppendFormat("{0},{1},{2},{3},{4},{5},{6},{7}", _ring.Id, _hole.Id, _output_point.x, _output_point.y, _output_point.z, _hole.Radius, _hole.Breakthrough, _hole.Comments)
+                    ' Comments is quoted when it holds a comma, quote or line break. Numbers
+                    ' use the invariant culture, like the XML export.
+                    _monobit_line.AppendFormat(CultureInfo.InvariantCulture, "{0},{1},{2},{3},{4},{5},{6},{7}", _ring.Id, _hole.Id, _output_point.x, _output_point.y, _output_point.z, _hole.Radius, _hole.Breakthrough, CsvField(_hole.Comments))
                     _monobit_line.AppendLine()
                 Next
             Next
@@ -340,6 +339,12 @@ Partial Public Class NewDebugForm
         MessageBox.Show(Me, "The file have exported successfully")
 
     End Sub
+
+    Private Shared Function CsvField(ByVal value As String) As String
+        If value Is Nothing Then Return ""
+        If value.IndexOfAny({","c, """"c, ControlChars.Cr, ControlChars.Lf}) < 0 Then Return value
+        Return """" & value.Replace("""", """""") & """"
+    End Function
 
     Private Sub ExportStation(ByVal sender As Object, ByVal e As EventArgs)
         OnRibbonButtonPressed(DirectCast(sender, ButtonItem))
