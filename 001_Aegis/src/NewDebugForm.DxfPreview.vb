@@ -34,8 +34,8 @@ Partial Public Class NewDebugForm
                 qtz(CType(sender, ButtonItem))
                 Me.panel_preview.Controls.Clear()
                 Dim dxfFileName As String = SelectDXFFile()
-                ' Only a Nothing result is treated as a cancelled dialog.
-                If Not dxfFileName Is Nothing Then
+                ' A Nothing or empty result is treated as a cancelled dialog.
+                If Not String.IsNullOrEmpty(dxfFileName) Then
                     HideAndShowNewChild(New DatamineForm(Me._global, dxfFileName))
                 End If
         End Select
@@ -72,7 +72,8 @@ Partial Public Class NewDebugForm
         End If
 
         dxfFileName = Common.UserPrompts.OpenFileDialogPrompt(Me, KEY_CHOOSE_BLOCK_DATA,
-                                                       KEY_DXF_FILES_FILTER, initialDirectory)
+                                                       String.Format(KEY_DXF_FILES_FILTER,
+                                                                     ProjectConstants.Mesh_DatamineFileExtension), initialDirectory)
         ' A cancelled dialog returns String.Empty, never Nothing, and leaves the remembered folder
         ' unchanged.
         If String.IsNullOrEmpty(dxfFileName) Then Return String.Empty
