@@ -187,7 +187,7 @@ Partial Class NewDebugForm
     Private Sub mCreateRingSetFromRings(xDatamineRings As IEnumerable(Of DatamineRing))
 
         If _global.ActiveProject.Drill Is Nothing Then
-            If String.IsNullOrEmpty(xDatamineRings(0).DrillRingName) Then
+            If xDatamineRings(0) Is Nothing OrElse String.IsNullOrEmpty(xDatamineRings(0).DrillRingName) Then
                 _global.ActiveProject.Drill = _global.DrillProvider.GetItem(_global.DrillProvider.ItemIDs()(0))
             Else
                 Dim xDrillId = xDatamineRings(0).DrillRingName
@@ -324,9 +324,21 @@ Partial Class NewDebugForm
             End If
         Next
 
-        ' The final ring is added as collected. Origin, azimuth, dip and pivots are set only at a
-        ' layer change.
-        If xCurrentDatamineRing.Holes.Count > 0 Then xRingSets.Add(xCurrentDatamineRing)
+        ' No layer change follows the final ring, so its origin, azimuth, dip and pivots are set
+        ' here before it is added.
+        If xCurrentDatamineRing.Holes.Count > 0 Then
+            Dim xLastRingPlane As Plane3 = New Plane3(xCurrentDatamineRing.Holes(0).Points(0), xCurrentDatamineRing.Holes(0).Points(1), xCurrentDatamineRing.Holes(xHoleCounter - 1).Points(0))
+            Dim xLastRingOrigin As Point3 = UUBase.Common.Math.Geometry.PiecewiseLinearPath3.FindIntersectionOfReferenceLineAndPlane(xAegisPath, xLastRingPlane)
+            xCurrentDatamineRing.Azimuth = mGetAzimuthFromPlane3(xLastRingPlane)
+            xCurrentDatamineRing.Dip = mGetDipFromPlane3(xLastRingPlane)
+            xCurrentDatamineRing.Origin = xLastRingOrigin
+
+            For Each xLastHole As KeyValuePair(Of Integer, DatamineHole) In xCurrentDatamineRing.Holes
+                xLastHole.Value.Pivot = mGetHoleExtendPivot(2.42, xLastHole.Value.Points(0), xLastHole.Value.Points(1), xLastHole.Key)
+            Next
+
+            xRingSets.Add(xCurrentDatamineRing)
+        End If
 
         Me.mCreateRingSetFromRings(xRingSets)
 
