@@ -263,7 +263,7 @@ Partial Public Class NewDebugForm
             For Each second As Point3 In points
                 If second IsNot first Then
                     For Each third As Point3 In points
-                        If third IsNot second Then
+                        If third IsNot second AndAlso third IsNot first Then
                             Dim plane As New Plane3(first, second, third)
                             Dim squaredError As Double = 0
                             For Each other As Point3 In points
