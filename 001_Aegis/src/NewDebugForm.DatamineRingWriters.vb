@@ -422,7 +422,7 @@ Partial Public Class NewDebugForm
 
         Dim ringset As RingSet
 
-        If ActiveProject.ActiveScenario.ActiveRingSet Is Nothing Then Exit Sub
+        If ActiveProject Is Nothing OrElse ActiveProject.ActiveScenario Is Nothing OrElse ActiveProject.ActiveScenario.ActiveRingSet Is Nothing Then Exit Sub
 
         ringset = ActiveProject.ActiveScenario.ActiveRingSet
 
