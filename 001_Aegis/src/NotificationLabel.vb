@@ -41,7 +41,7 @@ Public Class NotificationLabel
             Return _Image
         End Get
         Set(ByVal value As ImageType)
-            If _Image = value Then Exit Property
+            If _Image = value AndAlso (value <> ImageType.None OrElse TextLabel.Image Is Nothing) Then Exit Property
             _Image = value
 
             UpdateImage(_Image)
