@@ -61,8 +61,8 @@ Public Class PerBlastPrimerTableHeader
             ' Choosing a different column resets the unit postfix to Header.
             Me.UnitPostfix = PostfixOptions.Header
             setUnitConverter()
-            ' Listeners are notified under the name "Value", not "ColumnValue".
-            OnPropertyChanged("Value")
+            ' Listeners are notified under the name "ColumnValue".
+            OnPropertyChanged(COLUMN_VALUE_PROPERTY_IDENTIFIER)
         End Set
     End Property
 

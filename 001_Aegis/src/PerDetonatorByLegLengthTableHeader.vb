@@ -111,7 +111,7 @@ Public Class PerDetonatorByLegLengthTableHeader
                 ' combined unit postfix.
                 UnitPostfix = If(value = TableField.Detonator, TableHeader.PostfixOptions.Values, TableHeader.PostfixOptions.None)
                 setUnitConverter()
-                OnPropertyChanged("Value")
+                OnPropertyChanged(COLUMN_VALUE_PROPERTY_IDENTIFIER)
             End If
         End Set
     End Property

@@ -51,8 +51,7 @@ Public Class ProjectScenarioCostsTableHeader
             Me.Value = value
             ' Choosing a different column resets the unit postfix to Header.
             Me.UnitPostfix = PostfixOptions.Header
-            ' Listeners are notified under the name "Value", not "ColumnValue".
-            OnPropertyChanged("Value")
+            OnPropertyChanged(COLUMN_VALUE_PROPERTY_IDENTIFIER)
         End Set
     End Property
 
