@@ -151,8 +151,10 @@ Public Class PerDetonatorByDelayTableHeader
             ' project is metric.
             Dim useUnits As Boolean = Units = UnitType.Metric OrElse (isProjectMetric AndAlso Units = UnitType.Project)
             Select Case ColumnValue
-                Case TableField.Detonator, TableField.DelayNumber, TableField.Count
+                Case TableField.Detonator, TableField.Count
                     Return value.ToString()
+                Case TableField.DelayNumber
+                    Return formatColumnValue(CDbl(value), False)
                 Case TableField.Delay
                     ' Delay is always shown unrounded; this sets the shared rounding provider that
                     ' GetValueForFiltering also uses.

@@ -267,11 +267,12 @@ Public Class PerDetonatorByLegLengthAndDelayTableHeader
 
                 Select Case Me.Value
                     Case TableField.Detonator,
-                    TableField.Count,
-                    TableField.DelayNumber
-                        ' Detonator text was already formatted in getValue, and counts and delay
-                        ' numbers need no units.
+                    TableField.Count
+                        ' Detonator text was already formatted in getValue, and counts need no
+                        ' units.
                         retVal = value.ToString()
+                    Case TableField.DelayNumber
+                        retVal = formatColumnValue(CDbl(value), False)
                     Case TableField.Delay
                         ' This sets the shared rounding provider, so Delay cells always use
                         ' significant-digit rounding and the setting remains for later calls.
