@@ -70,8 +70,8 @@ Public Class PerDetonatorByLegLengthAndDelayTableHeader
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub setUnitConverter()
-        ' Count, DelayNumber and Blank assign no converter, so _unitConverter keeps whatever it
-        ' held before for those columns.
+        ' Count, DelayNumber and Blank use no converter, so _unitConverter is cleared for those
+        ' columns.
         Select Case Value
             Case TableField.Detonator, TableField.LegLength
                 _unitConverter = New UUBase.Common.Math.Units.LengthConverter(UUBase.Common.Math.Units.Length.Unit.m,
@@ -79,6 +79,8 @@ Public Class PerDetonatorByLegLengthAndDelayTableHeader
             Case TableField.Delay
                 _unitConverter = New UUBase.Common.Math.Units.TimeConverter(UUBase.Common.Math.Units.Time.unit.ms,
                                                                             UUBase.Common.Math.Units.Time.unit.ms)
+            Case Else
+                _unitConverter = Nothing
         End Select
     End Sub
 
