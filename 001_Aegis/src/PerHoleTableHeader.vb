@@ -162,33 +162,30 @@ Public Class PerHoleTableHeader
     Private _error_message As String
 
     ''' <summary>
-    ''' Returns an empty string when there is no formula. The flag from a failure stays set
-    ''' until CustomFormula changes. That first failure returns the formatted error text. Later
-    ''' calls return only the stored message and do not evaluate again.
+    ''' Returns an empty string when there is no formula. Each call evaluates the formula for
+    ''' the given row. A failure sets the flag, keeps its message and returns the formatted
+    ''' error text.
     ''' </summary>
     Public Function EvaluateFormula(ByVal model As HoleTableRowModel, projectIsBaseUnits As Boolean) As String
         If String.IsNullOrEmpty(CustomFormula) Then
             Return String.Empty
-        ElseIf _error Then
-            Return _error_message
         Else
             _model = model
         End If
-        ' The formula is parsed once per formula text. The same expression then serves every
-        ' row, and assignIdentifiers is called again for each row.
-        If _custom_formula Is Nothing Then
-            configureCustomFormula()
-        End If
 
         Try
+            ' The formula is parsed once per formula text. The same expression then serves every
+            ' row, and assignIdentifiers is called again for each row.
+            If _custom_formula Is Nothing Then
+                configureCustomFormula()
+            End If
             ' This overwrites the parameters with the values of the current _model before each
-            ' evaluation. A parameter that is set only under a condition keeps its last value
-            ' when that condition fails.
+            ' evaluation. A parameter that is set only under a condition is removed when that
+            ' condition fails.
             assignIdentifiers(_custom_formula)
             Return _custom_formula.Evaluate.ToString()
         Catch e As ArgumentException
-            ' Both catch blocks set the same flag. After any failure this column stops
-            ' evaluating until the formula text changes.
+            ' Both catch blocks set the same flag and keep the message of this failure.
             _error = True
             _error_message = e.Message
             Return String.Format(My.Resources.UI_Strings.str_Error_formatter_format1, e.Message)
@@ -202,10 +199,10 @@ Public Class PerHoleTableHeader
     Private Sub configureCustomFormula()
         _custom_formula = New NCalc.Expression(CustomFormula)
         _error = False
-        assignIdentifiers(_custom_formula)
         ' Using the Prameters collection that may be better.
         RemoveHandler _custom_formula.EvaluateFunction, AddressOf handleCustomFunction ' remove the handler so that duplicated calls don't occur
         AddHandler _custom_formula.EvaluateFunction, AddressOf handleCustomFunction
+        assignIdentifiers(_custom_formula)
     End Sub
 
     Private Sub assignIdentifiers(exp As NCalc.Expression)
@@ -226,6 +223,11 @@ Public Class PerHoleTableHeader
                 .Parameters("LAB_XR") = ptx.x
                 .Parameters("LAB_YR") = ptx.y
                 .Parameters("LAB_ELEVR") = ptx.z
+            Else
+                .Parameters.Remove("LAB_XINT")
+                .Parameters.Remove("LAB_XR")
+                .Parameters.Remove("LAB_YR")
+                .Parameters.Remove("LAB_ELEVR")
             End If
 
             .Parameters("LAB_L") = _model.HoleLength(usesUnits)
