@@ -304,11 +304,7 @@ Public Class PerRingSetTableHeader
                     End If
                 Next
 
-                If _unitConverter IsNot Nothing Then
-                    vd = convert(custVals.Sum(), projectIsBaseUnits)
-                Else
-                    vd = custVals.Sum()
-                End If
+                vd = custVals.Sum()
             ' Id, DrillID, ReferenceLineID and Blank have no total and show empty.
             Case Else
                 value = String.Empty
