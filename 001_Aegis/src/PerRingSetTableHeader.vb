@@ -188,7 +188,7 @@ Public Class PerRingSetTableHeader
                     value = custRes
                 End If
             Case TableField.DrillID
-                value = ringSet.Drill.ID
+                value = If(ringSet.Drill Is Nothing, String.Empty, ringSet.Drill.ID)
             Case TableField.ReferenceLineID
                 value = ringSet.ReferenceLine.Id
             Case Else
@@ -207,10 +207,10 @@ Public Class PerRingSetTableHeader
             Return String.Empty
         End If
 
-        ' A failure is sticky. Every later ring set gets the bare message, without the
-        ' str_Formula_error wrapping, until CustomFormula changes.
+        ' A failure is sticky. Every later ring set gets the same error text until
+        ' CustomFormula changes.
         If _customEvaluationFailed Then
-            Return _failureMessage
+            Return String.Format(My.Resources.UI_Strings.str_Formula_error, _failureMessage)
         End If
 
         If _expression Is Nothing Then

@@ -280,6 +280,9 @@ Public Class PerRingTableHeader
                 Return formatColumnValue(convert(RingsetCalculations.CalculateTonsRemaining(parentRingSet, ringEntity), projectIsBaseUnits), projectIsBaseUnits)
 
             Case TableField.DrillID
+                If ringEntity.RingSet.Drill Is Nothing Then
+                    Return String.Empty
+                End If
                 Return ringEntity.RingSet.Drill.ID
             Case TableField.ReferenceLineID
                 Return ringEntity.RingSet.ReferenceLine.Id
@@ -533,7 +536,7 @@ Public Class PerRingTableHeader
         ' evaluating again. This lasts until CustomFormula is set to a different text, which
         ' clears the flag.
         If _customFormulaHasError Then
-            Return _customFormulaErrorMessage
+            Return String.Format(My.Resources.UI_Strings.str_Formula_error, _customFormulaErrorMessage)
         End If
 
         ' The placeholder prompt text is treated as no formula. It is compared after trimming,
@@ -852,7 +855,7 @@ Public Class PerRingTableHeader
 
         If attributeName.Equals(CustomFormulas.ParameterNameDensity, StringComparison.InvariantCultureIgnoreCase) Then
 
-            args.Result = meshes.Sum(Function(v) v.Density)
+            args.Result = meshes.Sum(Function(v) v.Tonnage) / meshes.Sum(Function(v) v.Volume)
             Return
 
         ElseIf attributeName.Equals(CustomFormulas.ParameterNameTonnage, StringComparison.InvariantCultureIgnoreCase) Then
@@ -868,14 +871,14 @@ Public Class PerRingTableHeader
         End If
 
         ' The attribute is looked up only on the first mesh, and the sum below reads the same key
-        ' from every mesh.
+        ' from every mesh that has it.
         If Not meshes.First().Attributes.ContainsKey(attributeName) Then
             args.Result = ErrorMessages.str_Evaluation_attribute_not_found
             Return
         End If
 
 
-        args.Result = meshes.ToList().Sum(Function(m) m.Attributes(attributeName))
+        args.Result = meshes.Where(Function(m) m.Attributes.ContainsKey(attributeName)).Sum(Function(m) m.Attributes(attributeName))
     End Sub
 
 #Region "Totals"

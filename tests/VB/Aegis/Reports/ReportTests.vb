@@ -129,6 +129,15 @@ Namespace Aegis.Reports
             End Using
         End Sub
 
+        ''' <summary>A ring table's drill column on a ring set made without a drill (as NewProjectWithRingSet makes it) is empty.</summary>
+        <Fact>
+        Public Sub RingTableDrillColumnIsEmptyForARingSetWithoutADrill()
+            Dim ringSet As Global.Aegis.RingSet = Nothing
+            NewProjectWithRingSet(ringSet)
+            Dim header As New Global.Aegis.PerRingTableHeader() With {.ColumnValue = Global.Aegis.PerRingTableHeader.TableField.DrillID}
+            Assert.Equal(String.Empty, header.getValue(ringSet.RingEntities.First(), True))
+        End Sub
+
         ''' <summary>The items the editor's menus insert come back from the report's stream (its clone, as the editor opens it) as they went in.</summary>
         <Fact>
         Public Sub InsertedItemsAreReadBackFromTheReportsStream()
