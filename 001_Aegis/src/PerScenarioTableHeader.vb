@@ -66,7 +66,7 @@ Public Class PerScenarioTableHeader
                  TableField.TotalTonnage
                 MyBase._unitConverter = New WeightConverter(Weight.unit.tonne, Weight.unit.ushort)
             Case TableField.TotalChargeWeight
-                MyBase._unitConverter = New WeightConverter(Weight.unit.g, Weight.unit.kg)
+                MyBase._unitConverter = New WeightConverter(Weight.unit.kg, Weight.unit.lb)
             Case TableField.TotalLengthDrilled,
                  TableField.TotalChargeLength
                 MyBase._unitConverter = New LengthConverter(Length.Unit.m, Length.Unit.Feet)
