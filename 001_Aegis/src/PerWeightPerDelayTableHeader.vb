@@ -135,8 +135,8 @@ Public Class PerWeightPerDelayTableHeader
                 Dim returnList As List(Of String) = New List(Of String)()
                 For Each delayValue As Double In list
                     ' With unit postfixes on values the full value is printed with the unit, e.g.
-                    ' 25.7; otherwise it is truncated to 25.
-                    Dim newValue As String = If(Me._unitPostfix = PostfixOptions.Values, String.Format("{0} {1}", delayValue, New TimeConverter(Time.unit.millisecond, Time.unit.millisecond).BaseUnit), Math.Truncate(delayValue).ToString())
+                    ' 25.7; otherwise it is rounded by the column's rounding settings.
+                    Dim newValue As String = If(Me._unitPostfix = PostfixOptions.Values, String.Format("{0} {1}", delayValue, New TimeConverter(Time.unit.millisecond, Time.unit.millisecond).BaseUnit), _roundingProvider.RoundToString(delayValue))
                     returnList.Add(newValue)
                 Next
 
