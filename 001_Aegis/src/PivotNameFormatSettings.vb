@@ -17,7 +17,7 @@ Public Class PivotNameFormatSettings
     ''' it and it is the name sent in PropertyChanged.
     ''' </summary>
     Public Const PI_TEXT_STYLE As String = "TextStyle"
-    Private _textStyle As UUBase.Common.ObjectStyles.TextStyle = New UUBase.Common.ObjectStyles.TextStyle
+    Private WithEvents _textStyle As UUBase.Common.ObjectStyles.TextStyle = New UUBase.Common.ObjectStyles.TextStyle
     Public Const PI_X_OFFSET As String = "Xoffset"
     Private _xOffset As Single = 0
     Public Const PI_Y_OFFSET As String = "Yoffset"
@@ -25,7 +25,7 @@ Public Class PivotNameFormatSettings
     Public Const PI_ROTATION As String = "Rotation"
     Private _rotation As Single = 0
 
-    Private Sub textstyle_changed(sender As Object, e As PropertyChangedEventArgs)
+    Private Sub textstyle_changed(sender As Object, e As PropertyChangedEventArgs) Handles _textStyle.PropertyChanged
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(PI_TEXT_STYLE))
     End Sub
 
@@ -70,10 +70,11 @@ Public Class PivotNameFormatSettings
             Return Me._textStyle
         End Get
         Set(value As UUBase.Common.ObjectStyles.TextStyle)
-            If SetProperty(_textStyle, value, PI_TEXT_STYLE) Then
-                ' Forwards the new style's own edits as a TextStyle change on this row.
-                AddHandler _textStyle.PropertyChanged, AddressOf textstyle_changed
-            End If
+            ' The WithEvents field forwards the current style's own edits as a TextStyle change on
+            ' this row. It is assigned before the change is raised, not through SetProperty's ByRef.
+            If Object.Equals(_textStyle, value) Then Return
+            _textStyle = value
+            OnPropertyChanged(PI_TEXT_STYLE)
         End Set
     End Property
 
