@@ -1030,8 +1030,6 @@ Public Class PlanViewItem
         ShowHoleSetting1.Category = My.Resources.UI_Strings.str_Holes2
         _propertySettingsList.Add(ShowHoleSetting1)
 
-        MyBase.buildPropertySettingsList()
-
         Dim ShowHoleLabels As New PropertySettings(SHOW_HOLE_LABELS_PROPERTY_IDENTIFIER)
         ShowHoleLabels.DisplayName = My.Resources.UI_Strings.str_Show_Hole_Labels
         ShowHoleLabels.Description = My.Resources.UI_Strings.str_Display_the_name_associated_with_each
@@ -1674,9 +1672,9 @@ Public Class PlanViewItem
         ' Keeps the stored opacity within 0 to 100. NaN, infinities and negative values become 0,
         ' and values above 100 become 100.
         If (Double.IsNaN(_explosiveOpacity) OrElse Double.IsPositiveInfinity(_explosiveOpacity) OrElse Double.IsNegativeInfinity(_explosiveOpacity) OrElse _explosiveOpacity < 0) Then
-            writer.Write(0)
+            writer.Write(0.0)
         ElseIf _explosiveOpacity > 100 Then
-            writer.Write(100)
+            writer.Write(100.0)
         Else
             writer.Write(_explosiveOpacity)
         End If
