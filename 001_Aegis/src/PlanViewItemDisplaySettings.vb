@@ -142,7 +142,7 @@ Public Class PlanViewItemDisplaySettings
         End Set
     End Property
 
-    Public Const PI_ADJACENT_RING_SETTINGS As String = NameOf(_adjacentRingSettings)
+    Public Const PI_ADJACENT_RING_SETTINGS As String = NameOf(AdjacentRingSettings)
     Private _adjacentRingSettings As AdjacentRingsReportItemDisplaySettings
     Public Property AdjacentRingSettings As AdjacentRingsReportItemDisplaySettings
         Get
@@ -232,7 +232,7 @@ Public Class PlanViewItemDisplaySettings
         settings.UseRingSetGridSettings = Me.UseRingSetGridSettings
         settings.RingMarkerLineSettings = Me.RingMarkerLineSettings.Clone()
         settings.GridSettings = Me.GridSettings.Clone()
-        settings.AdjacentRingSettings = Me.AdjacentRingSettings.Clone()
+        settings.AdjacentRingSettings = Me.AdjacentRingSettings?.Clone()
         settings.AnnotatedPointDisplaySettings = Me.AnnotatedPointDisplaySettings.Clone()
         settings.WireframeRenderSettings = Me.WireframeRenderSettings.Clone()
         settings.PolylineRenderSettings = Me.PolylineRenderSettings.Clone()
@@ -267,7 +267,11 @@ Public Class PlanViewItemDisplaySettings
         ' When the source has no adjacent ring settings, the current ones are kept as they
         ' are.
         If Not settings.AdjacentRingSettings Is Nothing Then
-            Me.AdjacentRingSettings.Load(settings.AdjacentRingSettings)
+            If Me.AdjacentRingSettings Is Nothing Then
+                Me.AdjacentRingSettings = settings.AdjacentRingSettings.Clone()
+            Else
+                Me.AdjacentRingSettings.Load(settings.AdjacentRingSettings)
+            End If
         End If
 
         Me.WireframeRenderSettings.Load(settings.WireframeRenderSettings)
