@@ -43,7 +43,7 @@ Public Class PlanViewItemDisplaySettingsForm
                     MessageBoxDefaultButton.Button2) <> Windows.Forms.DialogResult.Yes Then Return
                 ' Order matters: the saved defaults are reset to the built-in values first, so the
                 ' dialog then reloads those values.
-                GlobalSettings.DefaultObjectSettings.Reports.PlanViewItemDisplaySettings.Load(PlanViewDisplaySettings.DefaultValue)
+                GlobalSettings.DefaultObjectSettings.Reports.PlanViewItemDisplaySettings.Load(New PlanViewItemDisplaySettings)
                 root.Load(GlobalSettings.DefaultObjectSettings.Reports.PlanViewItemDisplaySettings)
             End If
         End If
