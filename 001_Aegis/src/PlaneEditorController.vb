@@ -87,7 +87,7 @@ Public Class PlaneEditorController
 #Region "INotifyPropertyChanged Implementation"
 
     Private _X As Double
-    Public Const PI_X = "x"
+    Public Const PI_X = "X"
     Public Property X As Double
         Get
             Return _X
