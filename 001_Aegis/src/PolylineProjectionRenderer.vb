@@ -30,6 +30,9 @@ Public Class PolylineProjectionRenderer
         End Get
         Set(ByVal value As UUBase.Common.ObjectStyles.LineStyle2)
             If Object.Equals(value, Me._DisplayStyle) Then Return
+            If Me._DisplayStyle IsNot Nothing Then
+                RemoveHandler Me._DisplayStyle.PropertyChanged, AddressOf _DisplayStyle_PropertyChanged
+            End If
             Me._DisplayStyle = value
             If Me._DisplayStyle IsNot Nothing Then
                 ' Edits inside the style object are passed on as a DisplayStyle change, so
