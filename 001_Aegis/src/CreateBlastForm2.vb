@@ -505,7 +505,7 @@ Public Class CreateBlastForm2
             ' Only a change of value refreshes the tab backgrounds.
             If m_gradientEndColor <> value Then
                 m_gradientEndColor = value
-                SetTabControlBackground(TabControl1, GradientPanel1.StartColor, GradientPanel1.EndColor, GradientPanel1.Size.Height)
+                SetTabControlBackground(TabControl1, GradientPanel1.StartColor, m_gradientEndColor, GradientPanel1.Size.Height)
             End If
         End Set
     End Property

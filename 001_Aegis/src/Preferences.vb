@@ -194,7 +194,7 @@ Public Class Preferences
         Set(ByVal value As Color)
             If (_GradientEndColor <> value) Then
                 _GradientEndColor = value
-                ApplyGradientSizeChange(Me.TabControl1, Me.GradientPanel1.StartColor, Me.GradientPanel1.EndColor, Me.GradientPanel1.Size.Height)
+                ApplyGradientSizeChange(Me.TabControl1, Me.GradientPanel1.StartColor, _GradientEndColor, Me.GradientPanel1.Size.Height)
                 OnPropertyChanged(PI_GRADIENTENDCOLOR)
             End If
         End Set
