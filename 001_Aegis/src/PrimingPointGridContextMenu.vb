@@ -124,10 +124,10 @@ Public Class PrimingPointGridContextMenu
           item.Visible = AllowEdit
         Next
 
-        _updatePrimer.Enabled = editPrimer
-        _updateDetonator.Enabled = editDetonator
-        _updatePosition.Enabled = editPosition
-        _delete.Enabled = singlePrimer
+        _updatePrimer.Enabled = groupEnabled AndAlso editPrimer
+        _updateDetonator.Enabled = groupEnabled AndAlso editDetonator
+        _updatePosition.Enabled = groupEnabled AndAlso editPosition
+        _delete.Enabled = groupEnabled AndAlso singlePrimer
 
         _updateDelay.Visible = AllowEdit
         _updateDelayNumber.Visible = AllowEdit
