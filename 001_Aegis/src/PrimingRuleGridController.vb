@@ -186,7 +186,7 @@ Public Class PrimingRuleGridController
         ' character before "[", which drops the separating space. For example, "Cap A [12]"
         ' gives int1 = 6 and int2 = 9, so the name is "Cap A" and the id is 12. Both the name
         ' and the number must match.
-        If int1 >= 0 AndAlso int2 >= 0 AndAlso int1 <> int2 AndAlso int1 <= int2 Then
+        If int1 > 0 AndAlso int2 >= 0 AndAlso int1 <> int2 AndAlso int1 <= int2 Then
             pr_n = pl_str.Substring(0, int1 - 1)
             If Integer.TryParse(pl_str.Substring(int1 + 1, int2 - int1 - 1), pr_id) Then
                 If Primers Is Nothing OrElse Primers.Count = 0 Then Return Nothing
@@ -211,7 +211,7 @@ Public Class PrimingRuleGridController
 
         ' Parsing follows the same "name [id]" rule as GetPrimer. "Det B [3]" resolves to name
         ' "Det B" with DetonatorID 3.
-        If int1 < 0 OrElse int2 < 0 OrElse int1 = int2 OrElse int1 > int2 Then Return Nothing
+        If int1 <= 0 OrElse int2 < 0 OrElse int1 = int2 OrElse int1 > int2 Then Return Nothing
 
         Dim dn_n As String = pl_str.Substring(0, int1 - 1)
 
