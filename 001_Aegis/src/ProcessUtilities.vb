@@ -21,9 +21,10 @@ Friend Class ProcessUtilities
     Private Shared Function GetParentProcessId(ByVal proc As Process) As Integer
         Dim parent_id As Integer = 0
         Try
-            Dim management_object As New ManagementObject(String.Format("", proc.Id))
-            management_object.Get()
-            parent_id = Convert.ToInt32(management_object(""))
+            Using management_object As New ManagementObject(String.Format("", proc.Id))
+                management_object.Get()
+                parent_id = Convert.ToInt32(management_object(""))
+            End Using
         Catch ex As Exception
             ' Any lookup failure yields 0. That process then matches only a parent whose Id is 0.
             parent_id = 0
