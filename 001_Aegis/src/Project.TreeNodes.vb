@@ -215,7 +215,7 @@ Partial Public Class Project
                 addReferenceLine(DirectCast(l, AegisPath))
             End If
         Next
-        Me.m_WirefamesNode.Expanded = Me._expandWireframesNode
+        Me.m_PolylineCollectionNode.Expanded = Me._expandPolylinesNode
     End Sub
 
 
