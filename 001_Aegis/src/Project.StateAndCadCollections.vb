@@ -184,6 +184,9 @@ Partial Public Class Project
         End Get
         Set(value As GlobalSettings)
             If _GlobalSettings Is value Then Exit Property
+            If _GlobalSettings IsNot Nothing Then
+                RemoveHandler _GlobalSettings.Theme.PropertyChanged, AddressOf ThemeChange
+            End If
             _GlobalSettings = value
             ' Subscribe so ThemeChange runs when the theme changes. Assigning Nothing just skips
             ' the subscription.
