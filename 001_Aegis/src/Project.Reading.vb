@@ -419,7 +419,7 @@ Partial Public Class Project
             End If
 
         Catch ex As Exception When TypeOf ex Is EndOfStreamException OrElse TypeOf ex Is LoadingException(Of Project)
-            Throw New LoadingException(Of Project)(Me, String.Format(My.Resources.UI_Strings.str_Error_while_loading_Project), loadException)
+            Throw New LoadingException(Of Project)(Me, String.Format(My.Resources.UI_Strings.str_Error_while_loading_Project), If(TypeOf ex Is EndOfStreamException, ex, loadException))
         Catch ex As Exception
             Throw
         Finally
