@@ -65,8 +65,8 @@ Partial Public Class Project
                 Throw
 
             Catch ex As Exception
-                ' Other failures are logged and shown but not rethrown. Execution then carries
-                ' on to the recent documents and the dirty flag reset.
+                ' Other failures are logged and shown, then rethrown, so the recent documents
+                ' and the dirty flag are left untouched.
                 Dim newEx = New Exception(My.Resources.UI_Strings.str_Error_Could_Not_Save_Project, ex)
                 Dim clone As Project = Nothing
 
@@ -83,6 +83,7 @@ Partial Public Class Project
                 Using ev = New Common.ExceptionViewer(exceptionHandler)
                     ev.ShowDialog()
                 End Using
+                Throw
             End Try
         End If
 
@@ -96,8 +97,8 @@ Partial Public Class Project
             For i As Integer = _globalSettings.RecentDocuments.Count - 1 To 1 Step -1
                 ' The loop stops at 1 so the entry just inserted at 0 survives. Walking
                 ' backwards keeps RemoveAt from shifting entries not yet checked.
-                If _globalSettings.RecentDocuments(i).Id = _globalSettings.ActiveProject.Header.Id AndAlso
-                    _globalSettings.RecentDocuments(i).Location = _globalSettings.ActiveProject.Header.Location Then
+                If _globalSettings.RecentDocuments(i).Id = _header.Id AndAlso
+                    _globalSettings.RecentDocuments(i).Location = _header.Location Then
                     _globalSettings.RecentDocuments.RemoveAt(i)
                 End If
             Next
