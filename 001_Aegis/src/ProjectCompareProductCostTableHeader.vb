@@ -94,6 +94,8 @@ Public Class ProjectCompareProductCostTableHeader
         ' Case numbers follow the declaration order of TableField (Blank = 0 to Scenario = 7),
         ' so reordering or inserting enum members changes which cost detail each column shows.
         Select Case Value
+            Case 1 'Group
+                result = costItem.CostModelRuleGroup
             Case 2 'Name
                 result = costItem.CostModelRuleName
             Case 3 'Quantity
