@@ -216,7 +216,7 @@ Partial Public Class ProjectHeader : Implements ICloneable
 
 	''' <summary>
 	''' Always writes the current CLASS_VER layout. BinaryWriter throws on a Nothing string, so
-	''' every string field must be set before saving.
+	''' every string field except Keywords must be set before saving.
 	''' </summary>
 	Public Sub writeToStream(outputStream As Stream, saveAsReleaseVersion As Version)
 		Dim wrtr As New BinaryWriter(outputStream)
@@ -231,7 +231,7 @@ Partial Public Class ProjectHeader : Implements ICloneable
 		' or in any time zone. readFromStream turns them back into local time.
 		wrtr.Write(_createDate.ToUniversalTime.ToString(F, CultureInfo.InvariantCulture))
 		wrtr.Write(_lastModifiedDate.ToUniversalTime.ToString(F, CultureInfo.InvariantCulture))
-		wrtr.Write(_keywords)
+		wrtr.Write(If(_keywords, String.Empty))
 	End Sub
 
 
