@@ -34,7 +34,7 @@ Public Class ProjectHelperFunctions
 
 
     Public Shared Function IntersectsReferenceLine(reference_line As PiecewiseLinearPath3, re As RingEntity) As Boolean
-        If reference_line Is Nothing OrElse re Is Nothing Then Return False
+        If reference_line Is Nothing OrElse re Is Nothing OrElse re.Ring Is Nothing Then Return False
         Return Not Double.IsNaN(reference_line.intersectionParameter(re.Ring.plane))
     End Function
 
@@ -86,6 +86,7 @@ Public Class ProjectHelperFunctions
         ' Scales the whole oversized image into the requested square.
         G.DrawImage(output, New Rectangle(0, 0, size, size), New Rectangle(0, 0, ThumbnailModifer * size, ThumbnailModifer * size), GraphicsUnit.Pixel)
         G.Dispose()
+        output.Dispose()
         Return actual
     End Function
 End Class
