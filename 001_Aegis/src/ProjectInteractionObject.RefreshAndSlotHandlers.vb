@@ -16,13 +16,14 @@ Partial Public Class ProjectInteractionObject
     Private Sub ActiveRing_PropertyChanged(sender As Object, e As PropertyChangedEventArgs)
         ' An empty property name means every property of the ring may have changed, so the
         ' slot can be a different object than before. The slot is re-read here and its
-        ' handlers are attached again.
+        ' handlers are detached and attached again.
         If e.PropertyName = "" Then
             If ActiveRingEntity.SlotSelected Then
                 ' The slot is taken over only when the ring entity has a slot selected.
                 ' Otherwise _activeSlot keeps whatever value it held before.
                 _activeSlot = _activeRing.Slot
             End If
+            SetActiveSlotHandlers(False)
             SetActiveSlotHandlers(True)
         End If
         RaiseEvent ActiveRingPropertyChanged(sender, e)
