@@ -8,15 +8,15 @@ Public Class ProjectOptionsTree
     Private ColHeaderWireframe As DevComponents.AdvTree.ColumnHeader
     Private ColHeaderVisible As DevComponents.AdvTree.ColumnHeader
     Private ColHeaderTransparent As DevComponents.AdvTree.ColumnHeader
-    Private _showVisibleColumn As Boolean
-    Private _showTransparentColumn As Boolean
+    Private _showVisibleColumn As Boolean = True
+    Private _showTransparentColumn As Boolean = True
 
     Private Sub SetColumns()
         Me.Columns.Clear()
 
         ColHeaderWireframe = New DevComponents.AdvTree.ColumnHeader(My.Resources.UI_Strings.str_Wireframe) With {.Editable = False}
-        ColHeaderVisible = New DevComponents.AdvTree.ColumnHeader(My.Resources.UI_Strings.str_Visible) With {.Editable = False}
-        ColHeaderTransparent = New DevComponents.AdvTree.ColumnHeader(My.Resources.UI_Strings.str_Transparent) With {.Editable = False}
+        ColHeaderVisible = New DevComponents.AdvTree.ColumnHeader(My.Resources.UI_Strings.str_Visible) With {.Editable = False, .Visible = _showVisibleColumn}
+        ColHeaderTransparent = New DevComponents.AdvTree.ColumnHeader(My.Resources.UI_Strings.str_Transparent) With {.Editable = False, .Visible = _showTransparentColumn}
         Me.Columns.Add(ColHeaderWireframe)
         Me.Columns.Add(ColHeaderVisible)
         Me.Columns.Add(ColHeaderTransparent)
@@ -197,6 +197,8 @@ Public Class ProjectOptionsTree
         If MN IsNot Nothing Then
             MN.Mesh.Selected = False
         End If
+
+        MyBase.OnAfterNodeDeselect(e)
     End Sub
 
     ''' <summary>
@@ -209,6 +211,8 @@ Public Class ProjectOptionsTree
         If MeshNode IsNot Nothing Then
             MeshNode.Mesh.Selected = True
         End If
+
+        MyBase.OnAfterNodeSelect(e)
     End Sub
 
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
