@@ -43,6 +43,7 @@ Public Class ProjectReportsManager
 
 
         grid_reports.PrimaryGrid.Columns.Add(Col1)
+        grid_reports.PrimaryGrid.Columns.Add(Col4)
 
         grid_reports.PrimaryGrid.Columns.Add(Col3)
         grid_reports.PrimaryGrid.Columns.Add(Col2)
