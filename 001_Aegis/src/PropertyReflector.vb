@@ -63,7 +63,7 @@ Public Class PropertyReflector
     End Property
 
     Private Sub handleInstancePropertyChanged(ByVal sender As Object, ByVal e As ComponentModel.PropertyChangedEventArgs)
-        If e.PropertyName.Equals(Me._propertyName) Then
+        If String.IsNullOrEmpty(e.PropertyName) OrElse e.PropertyName.Equals(Me._propertyName) Then
             Me.OnPropertyChanged(NameOf(PropertyValue))
         End If
     End Sub
