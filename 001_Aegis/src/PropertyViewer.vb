@@ -219,20 +219,19 @@ Public Class PropertyViewer
                                           " "), _
                                           oPropertyReflector.PropertyValue.ToString.Replace(vbLf, _
                                           " ")))
-            OCSV.WriteLine(String.Format("{0};{1};{2}", _
+            OCSV.WriteLine(String.Format("{0};{1}", _
                                       oPropertyReflector.Description, _
-                                      Environment.NewLine, _
                                       oPropertyReflector.PropertyValue.ToString))
         Next
 
-        Dim writeBuffer As Byte() = Encoding.UTF8.GetBytes(Otext.ToString())
+        Dim writeBuffer As Byte() = Encoding.UTF8.GetBytes(OCSV.ToString())
         Dim ms As New MemoryStream
 
         ms.Write(writeBuffer, 0, writeBuffer.Length)
-        ' The CommaSeparatedValue slot gets the UTF-8 bytes of the colon lines, and the Text slot
-        ' gets the semicolon lines.
+        ' The CommaSeparatedValue slot gets the UTF-8 bytes of the semicolon lines, and the Text slot
+        ' gets the colon lines.
         data.SetData(DataFormats.CommaSeparatedValue, ms)
-        data.SetData(DataFormats.Text, OCSV.ToString())
+        data.SetData(DataFormats.Text, Otext.ToString())
         Clipboard.SetDataObject(data)
 
     End Sub
@@ -355,9 +354,9 @@ Partial Public Class UnitPropertyReflector
 
     Public Overrides Property Description() As String
         Get
-            ' The unit suffix is shown only for converted values, e.g. "Length" with target unit
+            ' The unit suffix is shown whenever a converter exists, e.g. "Length" with target unit
             ' "mm" gives "Length [mm]".
-            If Not _unitConverter Is Nothing AndAlso Not _propertyViewer.DisplayBaseUnits Then
+            If Not _unitConverter Is Nothing Then
                 Return String.Concat(MyBase.Description, " [", _
                                      If(_propertyViewer.DisplayBaseUnits, _
                                      _unitConverter.BaseUnit, _
