@@ -44,11 +44,17 @@ Public Class PyrotechnicDelaysChartControl
             End If
             _RowBindingList = value
             ''''' NOTE: This is necessary to make low level editor controlls operational through binding.
-            _RowBindingList.RaiseListChangedEvents = True
+            If _RowBindingList IsNot Nothing Then
+                _RowBindingList.RaiseListChangedEvents = True
+            End If
             PrimaryGrid.DataSource = _RowBindingList
             ' The binding manager is taken from this control's BindingContext for the same data
             ' source the grid shows.
-            RowBindingManager = MyBase.BindingContext(Me.PrimaryGrid.DataSource)
+            If _RowBindingList IsNot Nothing Then
+                RowBindingManager = MyBase.BindingContext(Me.PrimaryGrid.DataSource)
+            Else
+                RowBindingManager = Nothing
+            End If
             Update()
             ' This pass only applies the error colour and never clears it. It relies on grid row i
             ' showing list item i.
@@ -153,7 +159,7 @@ Public Class PyrotechnicDelaysChartControl
 
     Private Sub RowBindingListOnListChanged(ByVal sender As Object, ByVal e As ListChangedEventArgs)
         If Me.DesignMode Then Return
-        ' After an add, every row is checked again. Colours are only applied here, never removed.
+        ' After an add, every row is checked again. On an add, colours are only applied, never removed.
         If (e.ListChangedType = ListChangedType.ItemAdded) Then
             If (_RowBindingList IsNot Nothing) AndAlso Me.PrimaryGrid.Rows.Count > 0 Then
                 For i = 0 To _RowBindingList.Count - 1
@@ -164,18 +170,19 @@ Public Class PyrotechnicDelaysChartControl
                 Next
             End If
         Else
-            ' Events without an old position report -1 and stop here. Only the row at OldIndex is
-            ' evaluated again.
-            If e.OldIndex < 0 OrElse e.OldIndex >= Me.RowBindingList.Count Then Return
-            ' The error colour is cleared when this row's number no longer appears on any earlier
-            ' row.
-            If Not IsDelayNumberDuplicate(Me.RowBindingList.Item(e.OldIndex).DelayNumber, e.OldIndex) Then
-                DirectCast(DirectCast(Me.PrimaryGrid.Rows(e.OldIndex), GridRow).CellStyles.Default, VisualStyle).Background = Nothing
-            Else
-                If IsDelayNumberDuplicate(Me.RowBindingList.Item(e.OldIndex).DelayNumber, e.OldIndex) Then
-                    DirectCast(DirectCast(Me.PrimaryGrid.Rows(e.OldIndex), GridRow).CellStyles.Default, VisualStyle).Background = New Background(CalteNor.StromaGrid.GetRowErrorColor(DirectCast(Me.PrimaryGrid.Rows(e.OldIndex), GridRow).FullIndex, False))
+            ' Every row is evaluated again, whatever position the event reports.
+            If _RowBindingList Is Nothing Then Return
+            For i = 0 To System.Math.Min(_RowBindingList.Count, Me.PrimaryGrid.Rows.Count) - 1
+                ' The error colour is cleared when this row's number no longer appears on any earlier
+                ' row.
+                If Not IsDelayNumberDuplicate(Me.RowBindingList.Item(i).DelayNumber, i) Then
+                    DirectCast(DirectCast(Me.PrimaryGrid.Rows(i), GridRow).CellStyles.Default, VisualStyle).Background = Nothing
+                Else
+                    If IsDelayNumberDuplicate(Me.RowBindingList.Item(i).DelayNumber, i) Then
+                        DirectCast(DirectCast(Me.PrimaryGrid.Rows(i), GridRow).CellStyles.Default, VisualStyle).Background = New Background(CalteNor.StromaGrid.GetRowErrorColor(DirectCast(Me.PrimaryGrid.Rows(i), GridRow).FullIndex, False))
+                    End If
                 End If
-            End If
+            Next
         End If
     End Sub
 
