@@ -59,7 +59,7 @@ Public Class RealisticHolesPositions
 
     Public Function GetCalculatedHolePositions() As List(Of Point3)
         ' An empty map yields Nothing, not an empty list.
-        If _holesPositions.Count = 0 Then Return Nothing
+        If _holesPositions Is Nothing OrElse _holesPositions.Count = 0 Then Return Nothing
 
         Dim list = New List(Of Point3)
         For Each p In _holesPositions.Values
