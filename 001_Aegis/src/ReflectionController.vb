@@ -66,7 +66,7 @@ Public Class ReflectionController
 
                 ' StaticTensileStrength has no field of its own, so its notification must be
                 ' raised whenever either of its sources changes.
-                OnPropertyChanged("CustomStaticTensileStrength")
+                OnPropertyChanged("UseCustomStaticTensileStrength")
                 OnPropertyChanged("StaticTensileStrength")
             End If
         End Set
