@@ -91,6 +91,7 @@ Partial Public Class ReflectionViewControl
 
         ' The order of these two items matters. Index 0 means weight scaling and index 1 means
         ' energy scaling, which is how SelectedIndex is mapped from IsWeightScaled below.
+        ScalingCombo.Items.Clear()
         ScalingCombo.Items.Add(My.Resources.UI_Strings.str_CHARGE_WEIGHT3)
         ScalingCombo.Items.Add(My.Resources.UI_Strings.str_CHARGE_ENERGY)
         ScalingCombo.SelectedIndex = If(Controller.IsWeightScaled, 0, 1)
