@@ -901,8 +901,10 @@ Public Class ReflectionViewController : Inherits AbstractCalculatorController
         If Me.OriginalReflectionPointList Is Nothing Then
             Me.OriginalReflectionPointList = New BindingList(Of PointMarker)
             Me.OriginalReflectionPointList.RaiseListChangedEvents = True
-            Me.OriginalReflectionPointList.Add(New PointMarker(New Point2(ReflectionModel.ReflectionLine.SDReflectionPointWeight, ReflectionModel.ReflectionLine.DefaultCurve.FreeFaceStress), My.Resources.UI_Strings.str_Original_Reflection_Point_Weight, String.Empty))
-            Me.OriginalReflectionPointList.Add(New PointMarker(New Point2(ReflectionModel.ReflectionLine.SDReflectionPointEnergy, ReflectionModel.ReflectionLine.DefaultCurve.FreeFaceStress), My.Resources.UI_Strings.str_Original_Reflection_Point_Energy, String.Empty))
+            If ReflectionModel IsNot Nothing Then
+                Me.OriginalReflectionPointList.Add(New PointMarker(New Point2(ReflectionModel.ReflectionLine.SDReflectionPointWeight, ReflectionModel.ReflectionLine.DefaultCurve.FreeFaceStress), My.Resources.UI_Strings.str_Original_Reflection_Point_Weight, String.Empty))
+                Me.OriginalReflectionPointList.Add(New PointMarker(New Point2(ReflectionModel.ReflectionLine.SDReflectionPointEnergy, ReflectionModel.ReflectionLine.DefaultCurve.FreeFaceStress), My.Resources.UI_Strings.str_Original_Reflection_Point_Energy, String.Empty))
+            End If
         ElseIf Me.OriginalReflectionPointList.Count < 2 AndAlso ReflectionModel IsNot Nothing Then
             Me.OriginalReflectionPointList.Clear()
             Me.OriginalReflectionPointList.Add(New PointMarker(New Point2(ReflectionModel.ReflectionLine.SDReflectionPointWeight, ReflectionModel.ReflectionLine.DefaultCurve.FreeFaceStress), My.Resources.UI_Strings.str_Original_Reflection_Point_Weight, String.Empty))
