@@ -61,7 +61,7 @@ Partial Public Class RelativeHolesPositions
             End If
             Me.HolePositionsDict.Clear()
             For Each entity As RingEntity In Me.RingEntityRelations.Keys
-                If (Me.ForceCalculatingRelativeHoles) Then
+                If (Me.ForceCalculatingRelativeHoles OrElse Me.ForceCalculatingHolesPositions) Then
                     ' NaN when the entity has no radius; any comparison with NaN is false, so
                     ' CalculateRelativeHolesRadius then returns the spacing radius.
                     Dim forcedRadius As Double = If(Me.RelHolePositions_Radii.ContainsKey(entity), Me.RelHolePositions_Radii(entity), Double.NaN)
@@ -90,6 +90,10 @@ Partial Public Class RelativeHolesPositions
     End Function
 
     Public Function ObtainRingLineSegment(ByVal re As RingEntity, ByVal plane As CoordinatePlane3, ByVal ringIntersectionLine As Line, ByVal settings As HolesPositioningSettings) As LineSegment
+        If (Me.LastRingSet IsNot re.RingSet) Then
+            Me.ForceCalculatingRelativeHoles = True
+            Me.ForceCalculatingHolesPositions = True
+        End If
         Me.Update_RingEntityRelations(re.RingSet)
         If (Not Me.RingEntityRelations.ContainsKey(re)) Then
             Return Nothing
@@ -250,7 +254,7 @@ Partial Public Class RelativeHolesPositions
                     Dim slotHolePoint As Point3 = re.Ring.Slot.Coordinates.project(slotHole.Collar)
                     ' The offset projected on the plane: the difference of the two points' projections.
                     Dim slotHoleOffset As Vector3 = plane.project(slotHolePoint) - plane.project(slotCenter)
-                    Dim newPosition As Point3 = plane.project(slotHole.Collar) + slotHoleOffset + offset
+                    Dim newPosition As Point3 = slotCenterOnPlane + slotHoleOffset + offset
                     Dim slotScreenHole As ScreenHole = Me.Get_RelHoleAfterNewShape(slotHole, newPosition, plane, vp, CSng(settings.HoleScale), CSng(settings.SlotHoleScale), True)
                     ' Dictionary.Add throws if a hole already has an entry.
                     holesDict.Add(slotHole, slotScreenHole)
