@@ -25,7 +25,7 @@ Public Class RemoteDrillingBoundary : Implements IBindableObject
       Return _meshClass
     End Get
     Set(value As AegisMesh.MeshType)
-      SetProperty(_meshClass, value, PI_MESH_CLASS)
+      If SetProperty(_meshClass, value, PI_MESH_CLASS) Then OnPropertyChanged(PI_MESH_CLASS_NAME)
     End Set
   End Property
 
@@ -82,7 +82,7 @@ Public Class RemoteDrillingBoundary : Implements IBindableObject
     ' A null item or one of another type leaves every value unchanged and raises neither event.
     If boundary Is Nothing Then Exit Sub
     With boundary
-      ' Each assignment goes through SetProperty, so PropertyChanged fires once per value that
+      ' Each assignment goes through SetProperty, so PropertyChanged fires for each value that
       ' differs, all before ValuesLoaded.
       Enabled = .Enabled
       MeshClass = .MeshClass
