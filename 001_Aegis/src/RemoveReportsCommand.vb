@@ -49,7 +49,7 @@ Public Class RemoveReportsCommand
 
     Protected Overrides Sub InternalUndo(Optional token As CancellationToken = Nothing)
         ' Each report is reinserted at the index saved in InternalBackup.
-        For Each rep As KeyValuePair(Of BinaryReport, Integer) In _binaryReportsIndices
+        For Each rep As KeyValuePair(Of BinaryReport, Integer) In _binaryReportsIndices.OrderBy(Function(p) p.Value)
             _binaryReportsCollection.BinaryReports.Insert(rep.Value, rep.Key)
         Next
     End Sub
