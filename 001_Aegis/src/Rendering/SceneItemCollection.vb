@@ -43,13 +43,7 @@ Public Class SceneItemCollection
     Protected Overrides Sub OnCollectionChanged(e As Specialized.NotifyCollectionChangedEventArgs)
 
         If e.OldItems IsNot Nothing Then
-            For Each item As SceneItem In e.OldItems
-                If item Is Nothing Then
-                    Continue For
-                End If
-                RemoveHandler item.CursorChanged, AddressOf OnSceneCursorChanged
-                RemoveHandler item.Invalidated, AddressOf OnSceneItemInvalidated
-            Next
+            DetachItems(e.OldItems)
         End If
 
 
@@ -69,7 +63,18 @@ Public Class SceneItemCollection
     End Sub
 
     Protected Overrides Sub ClearItems()
+        DetachItems(Me)
         MyBase.ClearItems()
+    End Sub
+
+    Private Sub DetachItems(items As IEnumerable)
+        For Each item As SceneItem In items
+            If item Is Nothing Then
+                Continue For
+            End If
+            RemoveHandler item.CursorChanged, AddressOf OnSceneCursorChanged
+            RemoveHandler item.Invalidated, AddressOf OnSceneItemInvalidated
+        Next
     End Sub
 
 #End Region
@@ -97,6 +102,9 @@ Public Class SceneItemCollection
         Dim retList As New List(Of SceneItem)
 
         For Each item As SceneItem In sceneItemList
+            If item Is Nothing Then
+                Continue For
+            End If
             retList.Add(item)
             If item.Items IsNot Nothing Then
                 retList.AddRange(FlatList(item.Items))
