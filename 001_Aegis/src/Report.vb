@@ -463,6 +463,8 @@ Partial Public Class Report
             Throw New LoadingException(Of Report)(Me, String.Format(UI_Strings.str_Error_while_loading_Report, ID), load_error)
         Catch ex As Exception
             Throw
+        Finally
+            Loading = False
         End Try
     End Sub
 
@@ -557,6 +559,7 @@ Partial Public Class Report
     ''' </summary>
     Public Sub Write(outputStream As Stream, saveAsReleaseVersion As Version)
         BuildImageCache()
+        Try
         _ErrorLog = New Text.StringBuilder
         Dim binaryWriter As BinaryWriter
         binaryWriter = New BinaryWriter(outputStream)
@@ -606,6 +609,7 @@ Partial Public Class Report
             DesktopAlert.Show(UI_Strings.str_Aegis_encountered_an_error_while, My.Resources.AEGIS_48x48, eDesktopAlertColor.Orange, eAlertPosition.BottomRight, 60, 0, Nothing, AddressOf OnAlertMarkupLinkClick)
         End If
 
+        Finally
         ' Restores the shared images BuildImageCache removed. Only items with a bank index of 0 or
         ' more were cleared.
         For Each page As ReportPage In Me
@@ -616,6 +620,7 @@ Partial Public Class Report
                 End If
             Next
         Next
+        End Try
     End Sub
 
     Private _ErrorLog As Text.StringBuilder
