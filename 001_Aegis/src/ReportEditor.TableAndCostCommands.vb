@@ -163,8 +163,8 @@ Partial Public Class ReportEditor
             Return
         Else
             Dim ogsf As OriginGridSettingsForm = OriginGridSettingsForm.CreatePlanViewItemGridSettingsForm(Me._global, DirectCast(svis(0), SlotViewItem))
-            ogsf.ShowDialog(Me)
             ogsf.Center()
+            ogsf.ShowDialog(Me)
         End If
     End Sub
 
