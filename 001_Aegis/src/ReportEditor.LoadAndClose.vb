@@ -75,12 +75,12 @@ Partial Public Class ReportEditor
 
         Try
             ' The editor works on a clone, so _report stays untouched while editing and
-            ' printer.Report is the working copy. If there is no default printer, loading stops
-            ' here: printer stays Nothing, the page editor is never set up and CurrentReport
-            ' returns Nothing.
+            ' printer.Report is the working copy. If there is no default printer, the editor
+            ' closes here, as the page editor cannot be set up without it.
             printer = New ReportPrintDocument(_report.Clone)
         Catch ec As ReportPrintDocument.AegisDefaultPrinterException
             MessageBox.Show(ec.Message, My.Resources.UI_Strings.str_Printer_Issue, MessageBoxButtons.OK, MessageBoxIcon.Stop)
+            Me.Close()
             Exit Sub
         End Try
 
