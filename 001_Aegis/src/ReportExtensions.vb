@@ -164,8 +164,8 @@ Public Module ReportExtensions
         Dim tempPath = String.Format("{0}-{1}", ring_set.ID, current_ring.Id)
         If includeReportNameInFileName Then tempPath = String.Format("{0}-{1}", reportName, tempPath)
         tempPath = StringExtensions.GetUniqueName(tempPath, exportedImageNames, True, 0, False)
-        Dim image_path = UUBase.Common.files.Paths.GenerateNewFileName(path, tempPath, ".jpg")
-        Dim outputpath = System.IO.Path.Combine(path, UUBase.Common.files.Paths.MakeSafeFilename(image_path, "_"c))
+        Dim image_path = UUBase.Common.files.Paths.GenerateNewFileName(path, UUBase.Common.files.Paths.MakeSafeFilename(tempPath, "_"c), ".jpg")
+        Dim outputpath = System.IO.Path.Combine(path, image_path)
 
         ringview.DrawToImageFile(outputpath, ImageFormat.Jpeg, True) 'create an image of the ringview
         ' This returned name is what the CSV rows record for the image.
