@@ -419,8 +419,12 @@ Partial Public Class ReportItemCollection
                                             CInt(borderItem.Location.Y - borderWidth / 2 - 1),
                                             CInt(borderItem.Size.Width + borderWidth + 2),
                                             CInt(borderItem.Size.Height + borderWidth + 2))
-                Dim recordedMetafile As New Imaging.Metafile(memStream, Drawing.Graphics.FromHwndInternal(IntPtr.Zero).GetHdc(), bounds,
+                Dim screenGraphics As Drawing.Graphics = Drawing.Graphics.FromHwndInternal(IntPtr.Zero)
+                Dim screenHdc As IntPtr = screenGraphics.GetHdc()
+                Dim recordedMetafile As New Imaging.Metafile(memStream, screenHdc, bounds,
                                                              Imaging.MetafileFrameUnit.Pixel, Imaging.EmfType.EmfPlusDual)
+                screenGraphics.ReleaseHdc(screenHdc)
+                screenGraphics.Dispose()
                 Dim metaGraphics As Drawing.Graphics = Nothing
                 metaGraphics = System.Drawing.Graphics.FromImage(recordedMetafile)
                 Items(0).Draw(metaGraphics)
@@ -509,9 +513,12 @@ Partial Public Class ReportItemCollection
         End If
 
         If clipboardData.GetDataPresent(DataFormats.EnhancedMetafile, True) Then
-            If OpenClipboard(handle) AndAlso IsClipboardFormatAvailable(CF_ENHMETAFILE) <> 0 Then
-                Dim handleFromMetafile As IntPtr = GetClipboardData(CF_ENHMETAFILE)
-                ' The handle is read before the clipboard is closed. When the clipboard cannot be
+            If OpenClipboard(handle) Then
+                Dim handleFromMetafile As IntPtr = IntPtr.Zero
+                If IsClipboardFormatAvailable(CF_ENHMETAFILE) <> 0 Then
+                    handleFromMetafile = CopyEnhMetaFile(GetClipboardData(CF_ENHMETAFILE), IntPtr.Zero)
+                End If
+                ' The metafile is copied before the clipboard is closed. When the clipboard cannot be
                 ' opened or has no metafile, nothing is pasted.
                 CloseClipboard()
                 If Not handleFromMetafile = IntPtr.Zero Then
@@ -525,7 +532,7 @@ Partial Public Class ReportItemCollection
                     If metaFileRatio > 0 Then
                         ' The pasted width is capped at 500.
                         Dim imageWidth As Int32 = Math.Min(500, pastedMetafile.Size.Width)
-                        imageItem.Size = New Size(imageWidth, CInt(metaFileRatio * imageWidth))
+                        imageItem.Size = New Size(imageWidth, CInt(imageWidth / metaFileRatio))
                     Else
                         Dim imageHeight As Int32 = Math.Min(500, pastedMetafile.Size.Height)
                         imageItem.Size = New Size(CInt(metaFileRatio * imageHeight), imageHeight)
