@@ -553,10 +553,9 @@ Partial Public Class ReportPage
     Me.WriteToStream(ms, calmeZo.Aegis.Base.Version.MostRecent)
     ' Rewind so that the constructor reads the stream from its start.
     ms.Position = 0
-    ' Only Template, Project, RingSet, settings, Page and PageCount are copied onto the clone.
-    ' Index, Scenario and Blast keep their defaults, and each setter pushes its value down to
-    ' the deserialised items.
-    Return New ReportPage(ms) With {.Template = Me.Template, .Project = Me.Project, .RingSet = Me.RingSet, .ReportSettings = Me._ReportSettings, .Page = Me.Page, .PageCount = Me.PageCount}
+    ' Template, Project, Scenario, RingSet, Blast, settings, Index, Page and PageCount are copied
+    ' onto the clone, and each setter pushes its value down to the deserialised items.
+    Return New ReportPage(ms) With {.Template = Me.Template, .Project = Me.Project, .Scenario = Me.Scenario, .RingSet = Me.RingSet, .Blast = Me.Blast, .ReportSettings = Me._ReportSettings, .Index = Me.Index, .Page = Me.Page, .PageCount = Me.PageCount}
   End Function
 #End Region
 
