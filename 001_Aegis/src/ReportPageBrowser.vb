@@ -102,6 +102,12 @@ Public Class ReportPageBrowser
         GenerateThumbnails()
     End Sub
     Private Sub GenerateThumbnails()
+        If pThumbnails IsNot Nothing Then
+            For Each lOld As Tuple(Of ReportPage, System.Drawing.Rectangle, Image) In pThumbnails
+                If lOld.Item3 IsNot Nothing Then lOld.Item3.Dispose()
+            Next lOld
+            pThumbnails.Clear()
+        End If
         If pDocument Is Nothing Then Return
         pThumbnails = New List(Of Tuple(Of ReportPage, System.Drawing.Rectangle, Image))
         Dim lAspectRatio As Double = Document.PageSize.Width / Document.PageSize.Height
@@ -111,7 +117,7 @@ Public Class ReportPageBrowser
         ' Shrinks the width in steps of 20 until every page plus 10 px gaps fits the control
         ' height. For example, with ratio 0.75, height 600, width 220 and 3 pages, this stops at
         ' 140, because (140 / 0.75 + 10) * 3 + 10 = 600.
-        While (pThumbnailWidth / lAspectRatio + 10) * pDocument.Report.Count + 10 > Me.Height
+        While pThumbnailWidth > 20 AndAlso (pThumbnailWidth / lAspectRatio + 10) * pDocument.Report.Count + 10 > Me.Height
             pThumbnailWidth -= 20
         End While
 
@@ -156,12 +162,14 @@ Public Class ReportPageBrowser
             pThumbnails.Remove(lTuple)
             Dim lThumbnail As Image = pDocument.generateThumbnail(lPage, pThumbnailWidth, pThumbnailHeight)
             pThumbnails.Insert(lIndex, New Tuple(Of ReportPage, Drawing.Rectangle, Image)(lPage, lTuple.Item2, lThumbnail))
+            If lTuple.Item3 IsNot Nothing Then lTuple.Item3.Dispose()
             Me.Invalidate()
         End If
     End Sub
 
     Protected Overrides Sub OnMouseClick(ByVal e As System.Windows.Forms.MouseEventArgs)
         MyBase.OnMouseClick(e)
+        If pThumbnails Is Nothing Then Return
         ' AutoScrollPosition is negative when scrolled, so subtracting it turns client coordinates
         ' into content coordinates. Scrolled down 200 gives Y = -200, so a click at y 50 hits
         ' content y 250.
@@ -180,6 +188,7 @@ Public Class ReportPageBrowser
 
     Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
         MyBase.OnMouseMove(e)
+        If pThumbnails Is Nothing Then Return
 
         Dim lPoint As Drawing.Point = New System.Drawing.Point(e.X - Me.AutoScrollPosition.X, e.Y - Me.AutoScrollPosition.Y)
         ' This stays True only when the pointer is over no thumbnail, which means the old hover

@@ -65,6 +65,19 @@ Namespace Aegis.Reports
             Assert.True(asked)
         End Sub
 
+        ''' <summary>The page browser of the editor (ReportEditor.PageEditorAndGallery.vb) lays out a report of many pages, as a ring set's report has a page a ring.</summary>
+        <Fact>
+        Public Sub PageBrowserLaysOutAReportOfManyPages()
+            Dim report As New Global.Aegis.Report()
+            For i = 1 To 60
+                report.Add(New Global.Aegis.ReportPage())
+            Next
+            Using browser As New Global.Aegis.ReportPageBrowser() With {.Size = New Size(200, 600)}
+                browser.Document = New Global.Aegis.ReportPrintDocument(report)
+                Assert.Same(report(0), browser.SelectedPage)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
