@@ -395,6 +395,7 @@ Public Class ReportPageEditor
                             e.Graphics.DrawImage(dragging_drawing, rect_location, 0, 0, drawing_size.Width, drawing_size.Height, GraphicsUnit.Pixel, dragging_attributes)
                             dragging_graphics.Dispose()
                             dragging_drawing.Dispose()
+                            dragging_attributes.Dispose()
                         End If
                     End If
                     If TypeOf item_rect_pair.Item1 Is ILinearReportItem Then
@@ -611,11 +612,11 @@ Public Class ReportPageEditor
             ' then inserts the item at its default size at the press point.
             If Not (mouse_travel.Length() > 4) Then Return
 
-            ' The item is placed at the top-left of the drag box, in control pixels;
+            ' The item is placed at the press point, in control pixels;
             ' createInsertionItem divides by the display scale itself. The call also makes the
             ' new item the only selection entry and clears _insertionType, so the next move
             ' takes the resize branch.
-            Dim new_item As IReportItem = Me.createInsertionItem(New PointF(CSng(Math.Min(Me._clickStart.X, e.X)), CSng(Math.Min(Me._clickStart.Y, e.Y))))
+            Dim new_item As IReportItem = Me.createInsertionItem(New PointF(Me._clickStart.X, Me._clickStart.Y))
             If new_item IsNot Nothing Then
                 ' The item is on the page only long enough for a CAD view to Initialize. After
                 ' Remove it lives only in _selection. The left mouse-up adds it back because
@@ -888,7 +889,7 @@ Public Class ReportPageEditor
         ' clears the selection because a drag operation is set.
         Dim clicked_item As IReportItem = Me.findItemAt(e.X, e.Y)
         If clicked_item Is Nothing Then
-            Me._dragOperation = DragOperation.SelectRectangle
+            If e.Button <> MouseButtons.Middle Then Me._dragOperation = DragOperation.SelectRectangle
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("SelectedItems"))
             Me.Invalidate()
             Return
@@ -1040,12 +1041,18 @@ Public Class ReportPageEditor
                     RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("SelectedItems"))
                 End If
                 ' Rebuilt on every right release, so the Lock/Unlock caption and the closures
-                ' reflect the current selection. The _viewportMenuItem created here is enabled
-                ' by the loop below.
+                ' reflect the current selection. The _viewportMenuItem created here keeps the
+                ' enabled state, and the pan entry the check and visibility, set by the press.
+                Dim viewport_enabled As Boolean = Me._viewportMenuItem.Enabled
+                Dim pan_checked As Boolean = Me._panMenuItem.Checked
+                Dim pan_visible As Boolean = Me._panMenuItem.Visible
                 Me.buildContextMenu(Me._contextMenuBar)
-                ' Everything except the two paste entries is enabled exactly when something is
-                ' selected.
-                Dim selection_menu_items() As ContextMenuItem = {Me._copyMenuItem, Me._cutMenuItem, Me._arrangeMenuItem, Me._deleteMenuItem, Me._saveToGalleryMenuItem, Me._viewportMenuItem, Me._lockMenuItem}
+                Me._viewportMenuItem.Enabled = viewport_enabled
+                Me._panMenuItem.Checked = pan_checked
+                Me._panMenuItem.Visible = pan_visible
+                ' Everything except the two paste entries and the viewport entry is enabled
+                ' exactly when something is selected.
+                Dim selection_menu_items() As ContextMenuItem = {Me._copyMenuItem, Me._cutMenuItem, Me._arrangeMenuItem, Me._deleteMenuItem, Me._saveToGalleryMenuItem, Me._lockMenuItem}
                 For Each menu_item As ContextMenuItem In selection_menu_items
                     menu_item.Enabled = Me._selection.Count > 0
                 Next
@@ -1080,7 +1087,7 @@ Public Class ReportPageEditor
                     Dim rect_item As IRectangularReportItem = TryCast(item, IRectangularReportItem)
                     ' A rectangle is picked only if it lies wholly inside the band, and a
                     ' linear item only if all its points do.
-                    If rect_item IsNot Nothing AndAlso Me._selectionRectangle.Contains(New RectangleF(rect_item.Location, rect_item.Size)) Then
+                    If rect_item IsNot Nothing AndAlso Me._selectionRectangle.Contains(New RectangleF(rect_item.Location, rect_item.Size)) AndAlso Not Me._selection.Exists(Function(t) t.Item1 Is rect_item) Then
                         Me._selection.Add(New Tuple(Of IReportItem, Rectangle, PointF())(rect_item, New Rectangle(rect_item.Location, rect_item.Size), Nothing))
                         Me.SelectedItemsCollection.Add(rect_item)
                     End If
@@ -1093,7 +1100,7 @@ Public Class ReportPageEditor
                                 Exit For
                             End If
                         Next
-                        If all_points_inside Then
+                        If all_points_inside AndAlso Not Me._selection.Exists(Function(t) t.Item1 Is linear_item) Then
                             Me._selection.Add(New Tuple(Of IReportItem, Rectangle, PointF())(linear_item, New Rectangle(), linear_item.Points.ToArray()))
                             Me.SelectedItemsCollection.Add(linear_item)
                         End If
@@ -1461,7 +1468,7 @@ Public Class ReportPageEditor
     Public Sub paste(ByVal use_mouse_location As Boolean)
         Dim pasted_items As ReportItemCollection = ReportItemCollection.FromClipboard(Me.Handle)
         If use_mouse_location Then
-            Me.offsetItemsToLocation(Me._clickStart, pasted_items)
+            Me.offsetItemsToLocation(New Point(CInt(Me._clickStart.X / Me._displayScale), CInt(Me._clickStart.Y / Me._displayScale)), pasted_items)
         Else
             Me.offsetDuplicateItems(pasted_items)
         End If
@@ -1470,6 +1477,7 @@ Public Class ReportPageEditor
         Me.Page.AddRange(pasted_items)
         Me.Page.SetPageItemIndices()
         Me._selection.Clear()
+        Me.SelectedItemsCollection.Clear()
         For Each item As IReportItem In pasted_items
             Dim rect_item As IRectangularReportItem = TryCast(item, IRectangularReportItem)
             If rect_item IsNot Nothing Then
@@ -1499,7 +1507,10 @@ Public Class ReportPageEditor
         AddHandler page_selector.FormClosed, Sub()
                                                  If page_selector.DialogResult = DialogResult.OK Then
                                                      pages = page_selector.SelectedPages
-                                                     If pages Is Nothing OrElse pages.Count = 0 Then Return
+                                                     If pages Is Nothing OrElse pages.Count = 0 Then
+                                                         Me.Enabled = True
+                                                         Return
+                                                     End If
                                                      ' The clipboard is read once. Each target page gets
                                                      ' the result of its own Clone call, without a
                                                      ' location offset or duplicate shift.
