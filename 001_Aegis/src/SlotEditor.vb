@@ -125,6 +125,8 @@ Partial Public Class SlotEditor
         _addedPoints = New List(Of PointF)
         _ttHoverTimer = New Timer() With {.Interval = 500}
         AddHandler _ttHoverTimer.Tick, Sub(sender, e) _showToolTip()
+        ' The timer goes with the editor, so a pending tooltip never shows on a disposed editor.
+        AddHandler Disposed, Sub(sender, e) _ttHoverTimer.Dispose()
     End Sub
 
 #Region "Events"
