@@ -89,26 +89,30 @@ Public Class CADMeshesRenderer
         _overlays.Clear()
 
         For Each cADMesh As UU_CAD.CADMesh In CADMeshes
-
-            Dim meshSlice As New MeshSlice(cADMesh)
-            meshSlice.DisplayStyle.OutlineColor = cADMesh.Color
-            meshSlice.Show = cADMesh.Visible
-            _items_no_hull.Add(meshSlice)
-            ' The same MeshSlice instance sits in both collections, so switching ShowHull never
-            ' duplicates slices, and Show or color changes carry over.
-            _items_hull.Add(meshSlice)
-
-            Dim meshOverlay As New MeshHullOverlay(cADMesh)
-            meshOverlay.DisplayStyle.OutlineColor = cADMesh.Color
-            meshOverlay.Show = cADMesh.Visible
-            ' All overlays share one screen element.
-            meshOverlay.ScreenElement = MeshHullScreenElement
-            _items_hull.Add(meshOverlay)
-            _overlays(cADMesh) = meshOverlay
-
+            AddMeshItems(cADMesh)
         Next
         Items.AddRange(If(ShowHull, _items_hull, _items_no_hull))
     End Sub
+
+    ''' <summary>Makes the mesh's slice, in both cached collections, and its hull overlay; returns the slice.</summary>
+    Private Function AddMeshItems(cADMesh As CADMesh) As MeshSlice
+        Dim meshSlice As New MeshSlice(cADMesh)
+        meshSlice.DisplayStyle.OutlineColor = cADMesh.Color
+        meshSlice.Show = cADMesh.Visible
+        _items_no_hull.Add(meshSlice)
+        ' The same MeshSlice instance sits in both collections, so switching ShowHull never
+        ' duplicates slices, and Show or color changes carry over.
+        _items_hull.Add(meshSlice)
+
+        Dim meshOverlay As New MeshHullOverlay(cADMesh)
+        meshOverlay.DisplayStyle.OutlineColor = cADMesh.Color
+        meshOverlay.Show = cADMesh.Visible
+        ' All overlays share one screen element.
+        meshOverlay.ScreenElement = MeshHullScreenElement
+        _items_hull.Add(meshOverlay)
+        _overlays(cADMesh) = meshOverlay
+        Return meshSlice
+    End Function
 
 
     Private Sub OnMeshesChanged(sender As Object, e As NotifyCollectionChangedEventArgs)
@@ -123,21 +127,8 @@ Public Class CADMeshesRenderer
                 Dim cADMesh As CADMesh = TryCast(obj, CADMesh)
                 If cADMesh IsNot Nothing Then
 
-                    Dim meshSlice As New MeshSlice(cADMesh)
-                    meshSlice.DisplayStyle.OutlineColor = cADMesh.Color
-                    meshSlice.Show = cADMesh.Visible
-                    _items_no_hull.Add(meshSlice)
-                    _items_hull.Add(meshSlice)
-
-                    Dim meshOverlay As New MeshHullOverlay(cADMesh)
-                    meshOverlay.DisplayStyle.OutlineColor = cADMesh.Color
-                    meshOverlay.Show = cADMesh.Visible
-                    meshOverlay.ScreenElement = MeshHullScreenElement
-                    _items_hull.Add(meshOverlay)
-                    _overlays(cADMesh) = meshOverlay
-
-                    Items.Add(meshSlice)
-                    If ShowHull Then Items.Add(meshOverlay)
+                    Items.Add(AddMeshItems(cADMesh))
+                    If ShowHull Then Items.Add(_overlays(cADMesh))
 
                 End If
             Next
