@@ -157,7 +157,7 @@ Namespace DBAdmin
                     ' The file name is the item's name, passed through MakeSafeFilename, plus the
                     ' extension. Two items with the same name map to one path, so the later export
                     ' writes to the file the earlier one wrote.
-                    Dim filename As String = String.Format("{0}{1}", UUBase.Common.files.Paths.MakeSafeFilename(item.Name, CChar(String.Empty)), ProjectConstants.MineFileExtension)
+                    Dim filename As String = ExportFileName(item.Name, ProjectConstants.MineFileExtension)
                     Export(item, IO.Path.Combine(path, filename))
                 Next
 
@@ -171,7 +171,7 @@ Namespace DBAdmin
             Dim path = UserPrompts.BrowseFolderDialogPrompt(Me, My.Resources.UI_Strings.str_Select_the_folder_to_export_the, String.Empty)
             If Not String.IsNullOrEmpty(path) Then
                 For Each item As Supplier In RepositoryService.Suppliers.Items()
-                    Dim filename As String = String.Format("{0}{1}", UUBase.Common.files.Paths.MakeSafeFilename(item.Name, CChar(String.Empty)), ProjectConstants.SupplierFileExtension)
+                    Dim filename As String = ExportFileName(item.Name, ProjectConstants.SupplierFileExtension)
                     Export(item, IO.Path.Combine(path, filename))
                 Next
                 System.Windows.Forms.MessageBox.Show(Me, My.Resources.UI_Strings.str_Export_complete, "Aegis")
@@ -182,7 +182,7 @@ Namespace DBAdmin
             Dim path = UserPrompts.BrowseFolderDialogPrompt(Me, My.Resources.UI_Strings.str_Select_the_folder_to_export_the1, String.Empty)
             If Not String.IsNullOrEmpty(path) Then
                 For Each item As UUBase.Common.Core.Explosive In RepositoryService.Explosives.Items()
-                    Dim filename As String = String.Format("{0}{1}", UUBase.Common.files.Paths.MakeSafeFilename(item.Name, CChar(String.Empty)), ProjectConstants.ExplosiveFileExtension)
+                    Dim filename As String = ExportFileName(item.Name, ProjectConstants.ExplosiveFileExtension)
                     Export(item, IO.Path.Combine(path, filename))
                 Next
                 System.Windows.Forms.MessageBox.Show(Me, My.Resources.UI_Strings.str_Export_complete, "Aegis")
@@ -195,7 +195,7 @@ Namespace DBAdmin
             Dim path = UserPrompts.BrowseFolderDialogPrompt(Me, My.Resources.UI_Strings.str_Select_the_folder_to_export_the_rocks, String.Empty)
             If Not String.IsNullOrEmpty(path) Then
                 For Each item As Rock In RepositoryService.Rocks.Items()
-                    Dim filename As String = String.Format("{0}{1}", UUBase.Common.files.Paths.MakeSafeFilename(item.Name, CChar(String.Empty)), ProjectConstants.RockFileExtension)
+                    Dim filename As String = ExportFileName(item.Name, ProjectConstants.RockFileExtension)
                     Export(item, IO.Path.Combine(path, filename))
                 Next
                 System.Windows.Forms.MessageBox.Show(Me, My.Resources.UI_Strings.str_Export_complete, "Aegis")
@@ -208,7 +208,7 @@ Namespace DBAdmin
             Dim path = UserPrompts.BrowseFolderDialogPrompt(Me, My.Resources.UI_Strings.str_Select_the_folder_to_export_the2, String.Empty)
             If Not String.IsNullOrEmpty(path) Then
                 For Each item As UUBase.Common.Core.Primer In RepositoryService.Primers.Items()
-                    Dim filename As String = String.Format("{0}{1}", UUBase.Common.files.Paths.MakeSafeFilename(item.Name, CChar(String.Empty)), ProjectConstants.PrimerFileExtension)
+                    Dim filename As String = ExportFileName(item.Name, ProjectConstants.PrimerFileExtension)
                     Export(item, IO.Path.Combine(path, filename))
                 Next
                 System.Windows.Forms.MessageBox.Show(Me, My.Resources.UI_Strings.str_Export_complete, "Aegis")
@@ -220,7 +220,7 @@ Namespace DBAdmin
             Dim path = UserPrompts.BrowseFolderDialogPrompt(Me, My.Resources.UI_Strings.str_Select_the_folder_to_export_the3, String.Empty)
             If Not String.IsNullOrEmpty(path) Then
                 For Each item As UUBase.Common.Core.Detonator In RepositoryService.Detonators.Items()
-                    Dim filename As String = String.Format("{0}{1}", UUBase.Common.files.Paths.MakeSafeFilename(item.Name, CChar(String.Empty)), ProjectConstants.DetonatorFileExtension)
+                    Dim filename As String = ExportFileName(item.Name, ProjectConstants.DetonatorFileExtension)
                     Export(item, IO.Path.Combine(path, filename))
                 Next
                 System.Windows.Forms.MessageBox.Show(Me, My.Resources.UI_Strings.str_Export_complete, "Aegis")
@@ -231,7 +231,7 @@ Namespace DBAdmin
             Dim path = UserPrompts.BrowseFolderDialogPrompt(Me, My.Resources.UI_Strings.str_Select_the_folder_to_export_the_drill, String.Empty)
             If Not String.IsNullOrEmpty(path) Then
                 For Each item As DrillRig In RepositoryService.DrillRigs.Items()
-                    Dim filename As String = String.Format("{0}{1}", UUBase.Common.files.Paths.MakeSafeFilename(item.Name, CChar(String.Empty)), ProjectConstants.DrillFileExtension)
+                    Dim filename As String = ExportFileName(item.Name, ProjectConstants.DrillFileExtension)
                     Export(item, IO.Path.Combine(path, filename))
                 Next
                 System.Windows.Forms.MessageBox.Show(Me, My.Resources.UI_Strings.str_Export_complete, "Aegis")
@@ -254,13 +254,18 @@ Namespace DBAdmin
                     For Each item In converters
                         ' Convention files are named from the converter Id, passed through
                         ' MakeSafeFilename, and not from a Name as the other exports are.
-                        Dim filename As String = String.Format("{0}{1}", UUBase.Common.files.Paths.MakeSafeFilename(item.Id, CChar(String.Empty)), ProjectConstants.ConverterFileExtension)
+                        Dim filename As String = ExportFileName(item.Id, ProjectConstants.ConverterFileExtension)
                         Export(item, IO.Path.Combine(path, filename))
                     Next
 
                 End If
             End If
         End Sub
+
+        ''' <summary>The file an export-all writes an item to: its name made safe for a file name, plus the extension.</summary>
+        Private Shared Function ExportFileName(name As String, extension As String) As String
+            Return String.Format("{0}{1}", UUBase.Common.files.Paths.MakeSafeFilename(name, CChar(String.Empty)), extension)
+        End Function
 #End Region
     End Class
 End Namespace
