@@ -119,11 +119,7 @@ Public Class BlastColorChargeScreenElement
 
     Private Sub CopyBlast()
         ' A deep copy keeps later in-place edits to the blasts detectable as differences.
-        If Me.Blasts Is Nothing Then
-            _blast_copy = Nothing
-        Else
-            _blast_copy = Me.Blasts.DeepCopy
-        End If
+        _blast_copy = If(Me.Blasts Is Nothing, Nothing, Me.Blasts.DeepCopy)
     End Sub
 
 #End Region
