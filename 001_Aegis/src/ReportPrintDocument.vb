@@ -161,7 +161,7 @@ Public Class ReportPrintDocument
                 ' When the ring at the template index has no slot, slot pages move to the
                 ' first ring that has one. If no ring has a slot, the page keeps the template
                 ' index.
-                If page.Context = IReportItem.ItemContext.Slot AndAlso inRingSet IsNot Nothing AndAlso inRingSet.RingEntities(inTemplateIndex).Ring.Slot Is Nothing Then
+                If page.Context = IReportItem.ItemContext.Slot AndAlso inRingSet IsNot Nothing AndAlso (inTemplateIndex >= inRingSet.RingEntities.Count OrElse inRingSet.RingEntities(inTemplateIndex).Ring.Slot Is Nothing) Then
                     For Each ringEntity As RingEntity In inRingSet.RingEntities
                         If ringEntity.Ring.Slot IsNot Nothing Then
                             page.Index = inRingSet.RingEntities.IndexOf(ringEntity)
@@ -176,7 +176,7 @@ Public Class ReportPrintDocument
                     ' For a ring set report, the page follows the position of the current ring
                     ' set instead of falling back to 0.
                     If inReport.Type = Aegis.Report.ReportType.RingSetReport AndAlso inScenario IsNot Nothing AndAlso inScenario.RingSets IsNot Nothing AndAlso inScenario.RingSets.Count > 0 Then
-                        page.Index = inScenario.RingSets.IndexOf(inRingSet)
+                        page.Index = Math.Max(0, inScenario.RingSets.IndexOf(inRingSet))
                     Else
                         page.Index = 0
                     End If
@@ -264,12 +264,11 @@ Public Class ReportPrintDocument
         Dim range As PrintRange = PrinterSettings.PrintRange
         Select Case range
             Case PrintRange.AllPages
-                ' FromPage and ToPage are 1-based and inclusive, while GetRange starts at 0.
-                ' FromPage 2 and ToPage 4 give GetRange(1, 3). GetRange throws if the range
-                ' runs past the report's page count.
-                Dim allCount As Integer = PrinterSettings.ToPage - PrinterSettings.FromPage + 1
-                printPagesEnumerator = New List(Of ReportPage)(inReport).GetRange(PrinterSettings.FromPage - 1, allCount).GetEnumerator()
+                ' All pages ignores FromPage and ToPage and prints the whole report.
+                printPagesEnumerator = New List(Of ReportPage)(inReport).GetEnumerator()
             Case PrintRange.SomePages
+                ' FromPage and ToPage are 1-based and inclusive, while GetRange starts at 0.
+                ' FromPage 2 and ToPage 4 give GetRange(1, 3).
                 Dim someCount As Integer = PrinterSettings.ToPage - PrinterSettings.FromPage + 1
                 printPagesEnumerator = New List(Of ReportPage)(inReport).GetRange(PrinterSettings.FromPage - 1, someCount).GetEnumerator()
             Case PrintRange.Selection
@@ -374,6 +373,7 @@ Public Class ReportPrintDocument
         ' Shrinks 2:1 from the supersampled image to the requested size.
         g.DrawImage(largeImage, New Rectangle(0, 0, width, height), New Rectangle(0, 0, THUMBNAIL_SUPERSAMPLING * width, THUMBNAIL_SUPERSAMPLING * height), GraphicsUnit.Pixel)
         g.Dispose()
+        largeImage.Dispose()
         Return thumbnail
     End Function
 
