@@ -235,7 +235,7 @@ Public Class PlanViewDimension
                     If refSideIsPositive Then
                         result.Insert(0, New LineSegment(ref, projectedPoints(0)))
 
-                    Else : result.Add(New LineSegment(ref, projectedPoints(projectedPoints.Count - 1)))
+                    Else : result.Add(New LineSegment(projectedPoints(projectedPoints.Count - 1), ref))
                     End If
                 End If
 
