@@ -123,6 +123,7 @@ Public Class RichTextItem
         _symbolResolver.RingEntity = _ring
         _symbolResolver.Blast = _blast
 
+        If _metaFile IsNot Nothing Then _metaFile.Dispose()
         _metaFile = Nothing
     End Sub
 
@@ -163,6 +164,7 @@ Public Class RichTextItem
         If _symbolResolver IsNot Nothing Then
             _richTextBox.Rtf = _symbolResolver.ParsedText
         End If
+        If _metaFile IsNot Nothing Then _metaFile.Dispose()
         _metaFile = Nothing
         ' Alpha is forced to 255 because RichTextBox does not accept a transparent BackColor.
         _backgroundColor = Color.FromArgb(255, _backgroundColor.R, _backgroundColor.G, _backgroundColor.B)
@@ -224,6 +226,9 @@ Public Class RichTextItem
             ' Use EM_FORMATRANGE to draw the rtf text.  
             Dim result As Integer = SendMessage(Handle, EM_FORMATRANGE, 1, lprng)
 
+            ' Free the formatting information cached by the control.
+            SendMessage(Handle, EM_FORMATRANGE, 0, IntPtr.Zero)
+
             ' Release allocated resources and DCs  
             Marshal.FreeCoTaskMem(lprng)
             ' The HDC must be released before the Graphics object can be used again.
@@ -250,11 +255,13 @@ Public Class RichTextItem
             Dim embeddedEMF = New IO.MemoryStream()
 
             Dim htmlGraphics As Graphics = Nothing
+            Dim screenGraphics As Graphics = Graphics.FromHwndInternal(IntPtr.Zero)
+            Dim screenHdc As IntPtr = screenGraphics.GetHdc()
 
             Try
                 _metaFile = New Imaging.Metafile(
                    embeddedEMF,
-                   Graphics.FromHwndInternal(IntPtr.Zero).GetHdc(),
+                   screenHdc,
                    Imaging.EmfType.EmfOnly
                    )
 
@@ -265,6 +272,8 @@ Public Class RichTextItem
 
                 htmlGraphics.Dispose()
             Finally
+                screenGraphics.ReleaseHdc(screenHdc)
+                screenGraphics.Dispose()
                 If embeddedEMF IsNot Nothing Then
                     embeddedEMF.Dispose()
                 End If
