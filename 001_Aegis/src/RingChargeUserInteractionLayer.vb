@@ -228,7 +228,9 @@ Public Class RingChargeUserInteractionLayer
         ' Same modifier rule as a click: Ctrl alone or Shift alone adds to the selection, and
         ' anything else replaces it.
         If Control.ModifierKeys = Keys.Control OrElse Control.ModifierKeys = Keys.Shift Then
-            Me.SelectedCharges.AddRange(_selected_charges)
+            For Each _charge As Charge In _selected_charges
+                If Not Me.SelectedCharges.Contains(_charge) Then Me.SelectedCharges.Add(_charge)
+            Next
         Else
             Me.SelectedCharges.Clear()
             Me.SelectedCharges.AddRange(_selected_charges)
