@@ -431,11 +431,10 @@ Public Class RingEntity
 
     Public ReadOnly Property OffsetReferencePoint As Point3
         Get
-            If _drillingParameters.UseInterval Then
+            If DrillingParameters.UseInterval Then
                 ' The sideways axis is drill direction × plane normal, which lies in the ring
-                ' plane at right angles to the drill direction. This reads _drillingParameters
-                ' directly, so the field must already be set; the lazy default in
-                ' DrillingParameters is not triggered here.
+                ' plane at right angles to the drill direction. This reads DrillingParameters
+                ' first, so the lazy default applies when the field is not yet set.
                 Dim offsetReferenceDirection As Vector3 = getDrillDirection().crossProduct(getPlane().normal).norm()
                 Return ReferencePoint + _drillingParameters.IntervalOffset * offsetReferenceDirection
             Else
@@ -675,9 +674,9 @@ Public Class RingEntity
     Public ReadOnly Property DetonatorCount() As Integer
         Get
             Dim total As Integer = 0
-            ' Sums the field filled by the last read of CountByDetonatorAndLegLength. It does not
-            ' compute the counts itself, and notifyGeometryChange sets that field to Nothing.
-            For Each pair As KeyValuePair(Of Tuple(Of Detonator, Double), Integer) In _countByDetonatorAndLegLength
+            ' Sums the counts from CountByDetonatorAndLegLength, which recomputes them on every
+            ' read.
+            For Each pair As KeyValuePair(Of Tuple(Of Detonator, Double), Integer) In CountByDetonatorAndLegLength
                 total += pair.Value
             Next
             Return total
@@ -809,6 +808,7 @@ Public Class RingEntity
         If Not _pivotingRegionIsManual AndAlso Not Double.IsNaN(value) Then
             If trueBurden Then
                 'Immediate attempt to update the distance in two dimensions (instead of on reload)
+                If RingsetActions.GetNextRing(Me.RingSet, Me) Is Nothing Then Return
                 Dim referenceLineToNextRing As New Line(ReferencePoint, New Vector3(Me.getPlane().normal.x, Me.getPlane().normal.y, 0))
                 ' The helper line follows the plane normal with z set to zero, so the burden is
                 ' measured in plan.
@@ -866,7 +866,7 @@ Public Class RingEntity
         If Not _pivotingRegionIsManual AndAlso Not Double.IsNaN(value) Then
             If trueBurden Then
                 If ReferencePoint IsNot Nothing AndAlso getPlane() IsNot Nothing Then
-                    If (RingsetActions.GetPreviousRing(Me.RingSet, Me).getPlane()) Is Nothing Then Return
+                    If RingsetActions.GetPreviousRing(Me.RingSet, Me) Is Nothing OrElse (RingsetActions.GetPreviousRing(Me.RingSet, Me).getPlane()) Is Nothing Then Return
                     'Immediate attempt to update the distance in two dimensions (instead of on reload)
                     Dim referenceLineToPreviousRing As New Line(ReferencePoint, New Vector3(Me.getPlane().normal.x, Me.getPlane().normal.y, 0))
                     Dim previousDrillPlanePoint As Point3 = Intersections.LineIntersectionPoint(RingsetActions.GetPreviousRing(Me.RingSet, Me).getPlane(), referenceLineToPreviousRing)
@@ -953,7 +953,7 @@ Public Class RingEntity
 
             ' Reloading replaces charges and primers, so manual charge or primer edits are lost
             ' and the state drops back to Holes. Re-priming alone only discards primer edits.
-            If _editState = EditStates.Holes OrElse _editState = EditStates.Charges OrElse _editState = EditStates.Primers Then
+            If RingSet IsNot Nothing AndAlso (_editState = EditStates.Holes OrElse _editState = EditStates.Charges OrElse _editState = EditStates.Primers) Then
                 If autoReloadHoles Then
                     RingSet.ReLoad(Me)
                     If _editState = EditStates.Charges OrElse _editState = EditStates.Primers Then EditState = EditStates.Holes
@@ -965,7 +965,7 @@ Public Class RingEntity
 
             ' After a survey import the state stays SurveyedHolesImported; the holes are reloaded
             ' or re-primed without changing it.
-            If _editState = EditStates.SurveyedHolesImported Then
+            If _editState = EditStates.SurveyedHolesImported AndAlso RingSet IsNot Nothing Then
                 If autoReloadHoles Then
                     RingSet.ReLoad(Me)
                 ElseIf autoRePrime Then
@@ -1258,11 +1258,11 @@ Public Class RingEntity
             otherholes.Add(hl.Id)
         Next
         ' Natural sort puts "10" after "2", so for ids 1, 2 and 10 the last id is 10 and numbering
-        ' resumes at 11. At least one hole is needed, because Last() throws on an empty list.
+        ' resumes at 11. An empty list gives no last id, so numbering starts at 1.
         otherholes.Sort(New UUBase.Common.Sorting.NaturalSortComparer(True))
 
         'find last hole with id set
-        Dim lastId As String = otherholes.Last()
+        Dim lastId As String = otherholes.LastOrDefault()
         ' Scans back for the last non-empty id. If none exists, lastId stays empty and the
         ' count-based start below applies.
         If String.IsNullOrEmpty(lastId) Then
@@ -1328,7 +1328,7 @@ Public Class RingEntity
                         ' an active charge shows its primers white.
                         If holeIsActiveOfProject Then chargeIsActiveOfProject = True
 
-                        Dim holeColor2 As System.Drawing.Color = If(chargeIsActiveOfProject, System.Drawing.Color.White, currentCharge.Explosive.Color)
+                        Dim holeColor2 As System.Drawing.Color = If(chargeIsActiveOfProject OrElse currentCharge.Explosive Is Nothing, System.Drawing.Color.White, currentCharge.Explosive.Color)
 
                         If Not currentCharge.Explosive Is Nothing AndAlso Not explosiveToMesh.ContainsKey(holeColor2) Then
                             explosiveToMesh.Add(holeColor2, New List(Of Mesh))
