@@ -263,9 +263,9 @@ Public Class RingEntityNaturalSortComparer
             ' When all shared segments match, the id with fewer segments comes first before
             ' the direction is applied.
             If nextParts.Length > curParts.Length Then
-                result = 1
-            ElseIf curParts.Length > nextParts.Length Then
                 result = -1
+            ElseIf curParts.Length > nextParts.Length Then
+                result = 1
             Else
                 result = 0
             End If
