@@ -72,8 +72,8 @@ Public Module RingEntityExtensions
         Dim pivot As Point3 = pivots.First().Item1
 
         For Each p In pivots
-            If Point3.distanceBetween(p.Item1, hole_pivot) < Point3.distanceBetween(p.Item1, pivot) Then
-                pivot = hole_pivot
+            If Point3.distanceBetween(p.Item1, hole_pivot) < Point3.distanceBetween(pivot, hole_pivot) Then
+                pivot = p.Item1
             End If
         Next
 
@@ -106,7 +106,7 @@ Public Module RingEntityExtensions
         If Double.IsNaN(value) Then Return
 
         If trueBurden Then
-            If re.ReferencePoint Is Nothing OrElse re.getPlane() Is Nothing OrElse GetPreviousRing(re).getPlane() Is Nothing Then Return
+            If re.ReferencePoint Is Nothing OrElse re.getPlane() Is Nothing OrElse GetPreviousRing(re) Is Nothing OrElse GetPreviousRing(re).getPlane() Is Nothing Then Return
 
             ' The normal's z is dropped, so the true burden is measured horizontally from this
             ' ring's reference point to the neighbouring plane.
@@ -148,6 +148,7 @@ Public Module RingEntityExtensions
         If Double.IsNaN(value) Then Return
 
         If trueBurden Then
+            If GetNextRing(re) Is Nothing Then Return
             Dim perpendicularLine As New Line(re.ReferencePoint, New Vector3(re.getPlane().normal.x, re.getPlane().normal.y, 0))
             Dim intersectionPoint As Point3 = Intersections.LineIntersectionPoint(GetNextRing(re).getPlane(), perpendicularLine)
 
