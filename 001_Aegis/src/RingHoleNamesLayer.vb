@@ -68,6 +68,7 @@ Public Class RingHoleNamesLayer
             ' height are subtracted.
             g.DrawString(_hole.Id, _font, _brush, New PointF(_text_position.X - _text_size.Width / 2,
                                                              _text_position.Y - _text_size.Height / 2))
+            _brush.Dispose()
         Next
     End Sub
 End Class
