@@ -173,9 +173,9 @@ Partial Public Class RingMarker
 
                     'if all else is equal return the smaller array
                     If nextMatches.Length > currMatches.Length Then
-                        temp = 1
-                    ElseIf currMatches.Length > nextMatches.Length Then
                         temp = -1
+                    ElseIf currMatches.Length > nextMatches.Length Then
+                        temp = 1
                     Else
                         temp = 0
                     End If
