@@ -67,6 +67,7 @@ Partial Public Class RingMarkerLineDisplaySettingsSection
         ' The length binds to the controller (base value, metres) rather than to the settings.
         Me.dui_ring_marker_fixed_length.DataBindings.Add(New Binding(NameOf(DoubleUnitInput3.BaseValue), Me.m_options, NameOf(RingMarkerLineDisplaySettingsSectionController.FixedRingMarkerLength), True, DataSourceUpdateMode.OnPropertyChanged))
 
+        Me.chk_show_ring_marker_lines.DataBindings.Clear()
         'BoundVisible
         If Me._ring_marker_settings IsNot Nothing Then
             Me.chk_show_ring_marker_lines.DataBindings.Add(New Binding(NameOf(CheckBox.Checked), _ring_marker_settings, NameOf(RingMarkerLineDisplaySettings.ShowRingMarkerLines), True, DataSourceUpdateMode.OnPropertyChanged))
