@@ -16,6 +16,7 @@ Public Class RingMarkerScreenElement
         Get
             If _settings Is Nothing Then
                 _settings = New RingMarkerScreenElementSettings
+                AddHandler _settings.PropertyChanged, AddressOf OnSettingChanged
             End If
 
             Return _settings
@@ -140,6 +141,7 @@ Public Class RingMarkerScreenElement
                     ' When no segment comes back, a two-unit marker is centred on the reference
                     ' point; for example, a centre of 5 gives 4 to 6.
                     If vSegment Is Nothing Then
+                        If vRingLine Is Nothing Then Continue For
                         Dim vCenter As Double = vRingLine.getProjectionComponentOf(ring.ReferencePoint)
                         vSegment = New LineSegment(vRingLine.getPointAt(vCenter - 1.0), vRingLine.getPointAt(vCenter + 1.0))
                     End If
@@ -195,6 +197,8 @@ Public Class RingMarkerScreenElement
             max = center + halfWidth
             min = center - halfWidth
         End If
+
+        If ringLine Is Nothing Then Return
 
         ' the world points
         Dim min_p As Point3 = ringLine.getPointAt(min)
