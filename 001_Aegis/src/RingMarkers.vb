@@ -64,10 +64,10 @@ Public Class RingMarkers
     ' The RingsetScreenElement getter never returns Nothing.
     If Show AndAlso Not g Is Nothing AndAlso Not viewport Is Nothing AndAlso Not RingsetScreenElement Is Nothing AndAlso Not RingsetScreenElement.Ringset Is Nothing Then
       For Each cr As RingEntity In RingsetScreenElement.Ringset.RingEntities
-        ' Every ring must already have a precomputed line in RingLines. A missing entry throws
-        ' instead of being skipped.
+        ' Rings are drawn from their precomputed line in RingLines. A missing entry is
+        ' skipped.
         If Not RingsetScreenElement.RingLines.ContainsKey(cr) Then
-          Throw New Exception("RingMarkers.Draw ringLines does not contain ring")
+          Continue For
         End If
         Dim markerlines As LineSegmentF = RingsetScreenElement.RingLines(cr)
         Dim linestyle As LineStyle2 = DisplaySettings.UneditedRingStyle.Clone
