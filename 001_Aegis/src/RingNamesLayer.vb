@@ -97,12 +97,13 @@ Public Class RingNamesLayer
 
             Dim screen_text_location As PointF = UUBase.Rendering.WorldCoordinates.Project_To_Screen(text_location, plane, viewport)
 
-            Dim myfont As Font = New Font("Century Gothic", 12)
+            Using myfont As Font = New Font("Century Gothic", 12)
 
-            Dim s As SizeF = g.MeasureString(ring.Id, myfont)
+                Dim s As SizeF = g.MeasureString(ring.Id, myfont)
 
-            ' Subtracting half the measured size centres the text on the projected point.
-            g.DrawString(ring.Id, myfont, Brushes.Black, New PointF(screen_text_location.X - (s.Width / 2), screen_text_location.Y - (s.Height / 2)))
+                ' Subtracting half the measured size centres the text on the projected point.
+                g.DrawString(ring.Id, myfont, Brushes.Black, New PointF(screen_text_location.X - (s.Width / 2), screen_text_location.Y - (s.Height / 2)))
+            End Using
 
         Next
     End Sub
