@@ -33,7 +33,7 @@ Public Class RingOutlineOverlayDisplaySettings
     ''' Forwards any change inside the style object as a change of the style itself.
     ''' </summary>
     Private Sub OnOutlineStyleChanged(sender As Object, e As PropertyChangedEventArgs)
-        OnPropertyChanged("OutlineStyle2")
+        OnPropertyChanged(PI_OUTLINE_STYLE)
     End Sub
 
     Private m_collarOffset As Double
@@ -182,7 +182,7 @@ Public Class RingOutlineOverlayDisplaySettings
             If Not m_OutlineStyle2 Is Nothing Then RemoveHandler m_OutlineStyle2.PropertyChanged, AddressOf OnOutlineStyleChanged
             m_OutlineStyle2 = value
             If Not m_OutlineStyle2 Is Nothing Then AddHandler m_OutlineStyle2.PropertyChanged, AddressOf OnOutlineStyleChanged
-            OnPropertyChanged("OutlineStyle2")
+            OnPropertyChanged(PI_OUTLINE_STYLE)
         End Set
     End Property
 
@@ -290,7 +290,12 @@ Public Class RingOutlineOverlayDisplaySettings
         IncludeSlot = other.IncludeSlot
         Enabled = other.Enabled
         ' The style is loaded into the current style object rather than assigned, so the reference
-        ' held here and its handler wiring stay as they are.
+        ' held here and its handler wiring stay as they are. The shared default is never loaded
+        ' into; an own style object is created in its place first.
+        If m_OutlineStyle2 Is Nothing OrElse m_OutlineStyle2 Is DefaultOutlineStyle2 Then
+            m_OutlineStyle2 = New LineStyle2(Color.Blue, 1, DashStyle.Solid)
+            AddHandler m_OutlineStyle2.PropertyChanged, AddressOf OnOutlineStyleChanged
+        End If
         OutlineStyle.Load(other.OutlineStyle)
         MeshTypeToTrace = other.MeshTypeToTrace
         ExtendToMesh = other.ExtendToMesh
