@@ -48,10 +48,9 @@ Public Class RingProductCostTableHeader
         Else
             Select Case Value
                 Case 0 : s = My.Resources.UI_Strings.str_Blank
-                ' Every non-blank field gets the same generic cost item label, not the name of the
-                ' chosen field.
+                ' Every non-blank field gets the name of the chosen field.
                 Case Else
-                    s = My.Resources.UI_Strings.str_Cost_Item
+                    s = GetScenarioCostItemFromEnum(CType(Value, TableField))
             End Select
         End If
 
