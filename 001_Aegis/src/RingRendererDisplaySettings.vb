@@ -176,6 +176,7 @@ Public Class RingRendererDisplaySettings
         Set(value As RingViewPivotPointDisplaySettings)
             If Not Object.Equals(_pivotPointDisplaySettings, value) Then
                 _pivotPointDisplaySettings = value
+                OnPropertyChanged("PivotPointDisplaySettings")
             End If
         End Set
     End Property
