@@ -66,7 +66,6 @@ Partial Public Class RingSet
             ' Changes are ignored unless the set is Editable. A non-Editable set keeps its line
             ' and raises no notification.
             If Editable AndAlso _referenceLine IsNot value Then
-                _referenceLine = value
                 ' first update parameters along path
                 Dim paramAlongPath As Double
                 For Each re In _ringEntities
@@ -74,13 +73,14 @@ Partial Public Class RingSet
                         Continue For
                     End If
 
-                    paramAlongPath = Intersections.IntersectionComponentPlanePath(_referenceLine, re.Ring.plane)
+                    paramAlongPath = Intersections.IntersectionComponentPlanePath(value, re.Ring.plane)
                     ' A ring's plane must cut the new line within 0.01 of either end. For a line
                     ' of length 40, a parameter from -0.01 to 40.01 is accepted.
-                    If paramAlongPath < -0.01 OrElse paramAlongPath > _referenceLine.length + 0.01 Then
+                    If paramAlongPath < -0.01 OrElse paramAlongPath > value.length + 0.01 Then
                         Throw New Exception("Shifting or rotation of ring set should not create rings that do not intersect the reference line.")
                     End If
                 Next
+                _referenceLine = value
                 ' The flag is False while the parameters are rewritten and True again once every
                 ' ring has its new value.
                 _parametersInitialized = False
