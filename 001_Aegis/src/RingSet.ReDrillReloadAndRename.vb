@@ -104,10 +104,12 @@ Partial Public Class RingSet
 			ringEntity.Ring = New Ring() With {.plane = ringEntity.getPlane, .Id = ringEntity.Id}
 		Catch ex As Exception
 			' Cancellation must reach the caller so a batch of re-drills can stop. Any other
-			' exception is swallowed and the ring is left as it was.
-			If TypeOf ex Is OperationCanceledException Then
+			' exception is recorded on the ring as a drilling error and the ring is reset.
+			If TypeOf ex Is OperationCanceledException OrElse ringEntity Is Nothing Then
 				Throw
 			End If
+			ringEntity.ErrorData = New DrillingException(ex.Message)
+			ringEntity.Ring = New Ring() With {.plane = ringEntity.getPlane, .Id = ringEntity.Id}
 		End Try
 
 	End Sub
@@ -246,7 +248,7 @@ Partial Public Class RingSet
 
 		For Each re In Me.RingEntities
 
-			If re Is Nothing Then Exit Sub
+			If re Is Nothing Then Continue For
 
 			If re.Ring IsNot Nothing AndAlso re.Ring.Holes IsNot Nothing AndAlso re.Ring.Holes.Count > 0 Then
 				For Each hh In re.Ring.Holes
@@ -379,7 +381,7 @@ Partial Public Class RingSet
 
 			If myRingEntities.Count > 0 Then
 				For Each xr In myRingEntities
-					xr.Ring.Id = .GetNextName(xr.ReferencePoint)
+					xr.Id = .GetNextName(xr.ReferencePoint)
 				Next
 			End If
 
