@@ -62,11 +62,10 @@ Partial Public Class RingSet
         Next
 
         If (maxT - minT < 1) Then 'Keeps ring marker line minimum length
-            ' Widens a short marker around its midpoint. The second line uses the new maxT, so the
-            ' result spans 1.5 plus a quarter of the old span. Example: minT 0 and maxT 0.4 give
-            ' maxT 1.2 and minT -0.4, a length of 1.6.
+            ' Widens a short marker around its midpoint to a length of 2. Example: minT 0 and
+            ' maxT 0.4 give maxT 1.2 and minT -0.8.
             maxT = 0.5 * (minT + maxT + 2)
-            minT = 0.5 * (minT + maxT - 2)
+            minT = maxT - 2
         End If
 
         Return New UUBase.Common.Math.Geometry.LineSegmentF(To2d(intersectionLine.getPointAt(minT), plane), To2d(intersectionLine.getPointAt(maxT), plane))
@@ -141,11 +140,11 @@ Partial Public Class RingSet
                 Dim copyCount As Integer = 0
                 Dim ringId As String = _ring.Id
 
-                ' The count is taken against the Id before renaming, so the loop stops once this
-                ' ring no longer shares it; for a pair, the second ring "R1" becomes "R1_1".
-                Do While Me.RingEntities.Where(Function(f) f.Id = ringId).Count > 1
+                ' The loop stops once no other ring shares this ring's Id; for a pair, the second
+                ' ring "R1" becomes "R1_1".
+                Do While Me.RingEntities.Where(Function(f) f.Id = _ring.Id).Count > 1
                     copyCount += 1
-                    _ring.Id = String.Format("{0}_{1}", _ring.Id, copyCount)
+                    _ring.Id = String.Format("{0}_{1}", ringId, copyCount)
                 Loop
             End If
 
@@ -154,9 +153,8 @@ Partial Public Class RingSet
             'Enforce unique hole IDs
             Dim holeIds As New List(Of String)
             If (_ring.Ring.Holes Is Nothing) Then
-                ' Return leaves the whole method, so rings after one with no hole list keep their
-                ' IDs unchecked.
-                Return
+                ' A ring with no hole list is skipped and the remaining rings are still checked.
+                Continue For
             End If
 
             For Each hole As UUBase.Common.Core.Hole In _ring.Ring.Holes
@@ -164,9 +162,9 @@ Partial Public Class RingSet
                     Dim copyCount As Integer = 0
                     Dim holeId As String = hole.Id
 
-                    Do While hole.Ring.Holes.Where(Function(f) f.Id = holeId).Count > 1
+                    Do While hole.Ring.Holes.Where(Function(f) f.Id = hole.Id).Count > 1
                         copyCount += 1
-                        hole.Id = String.Format("{0}_{1}", hole.Id, copyCount)
+                        hole.Id = String.Format("{0}_{1}", holeId, copyCount)
                     Loop
                 End If
 
@@ -502,8 +500,8 @@ Partial Public Class RingSet
                     ' circles, and the old fields are cleared.
                     If Me._AutoGenerateCircles Then
                         Dim _defaultCircleStyle = Me._DisplaySettings.RingViewDisplaySettings.ToeCircleOverlayDisplaySettings.DefaultCircleStyle
-                        Me._DisplaySettings.RingViewDisplaySettings.ToeCircleOverlayDisplaySettings.Circles.Add(New CircleSettings With {.Enabled = True, .LineStyle = _defaultCircleStyle, .Radius = Me._CircleRadius_Collar})
-                        Me._DisplaySettings.RingViewDisplaySettings.CollarCircleOverlayDisplaySettings.Circles.Add(New CircleSettings With {.Enabled = True, .LineStyle = _defaultCircleStyle, .Radius = Me._CircleRadius_Toe})
+                        Me._DisplaySettings.RingViewDisplaySettings.ToeCircleOverlayDisplaySettings.Circles.Add(New CircleSettings With {.Enabled = True, .LineStyle = _defaultCircleStyle, .Radius = Me._CircleRadius_Toe})
+                        Me._DisplaySettings.RingViewDisplaySettings.CollarCircleOverlayDisplaySettings.Circles.Add(New CircleSettings With {.Enabled = True, .LineStyle = _defaultCircleStyle, .Radius = Me._CircleRadius_Collar})
 
                         Me._AutoGenerateCircles = False
                         Me._CircleRadius_Collar = 0

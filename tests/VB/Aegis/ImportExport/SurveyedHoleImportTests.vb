@@ -94,6 +94,24 @@ Namespace Aegis.ImportExport
             Assert.Contains(shown, Function(name) name.Contains("MessageBox"))
         End Sub
 
+        ''' <summary>Surveyed rings, and holes of a ring, that share a name (as from several files) are given names of their own before matching.</summary>
+        <Fact>
+        Public Sub SurveyedRingsAndHolesOfOneNameAreGivenNamesOfTheirOwn()
+            Dim surveyed As New Global.Aegis.RingSet("Survey", Global.Aegis.RingSet.SourceType.Surveyed)
+            For i As Integer = 1 To 3
+                Dim ring As New Ring("R1")
+                ring.Holes.Add(New Hole("H1", New Polyline({New Point3(i, 0, 0), New Point3(i, 0, 10)}), 0.045))
+                surveyed.RingEntities.Add(New Global.Aegis.RingEntity(ring))
+            Next
+            For Each x In {5.0, 6.0}
+                surveyed.RingEntities(0).Ring.Holes.Add(New Hole("H1", New Polyline({New Point3(x, 0, 0), New Point3(x, 0, 10)}), 0.045))
+            Next
+            ' The renaming must come to an end.
+            Assert.True(Threading.Tasks.Task.Run(AddressOf surveyed.EnforceUniqueRingAndHoleIDs).Wait(10000))
+            Assert.Equal(3, surveyed.RingEntities.Select(Function(r) r.Id).Distinct().Count())
+            Assert.Equal(3, surveyed.RingEntities(0).Ring.Holes.Select(Function(h) h.Id).Distinct().Count())
+        End Sub
+
         ''' <summary>The manual import (the main window's "Manual Import" command, for the active ring set): a hole's drilled length typed in.</summary>
         <Fact>
         Public Sub ManuallyEnteredLengthLandsInANewScenarioOfTheProject()
