@@ -414,6 +414,7 @@ Public Class RingSetHolesToggleClickSelectionLayer
 
         For Each kvp_hole In RingsetHolesScreenElement.HoleCenters
             If blacklistedHoles.Contains(kvp_hole.Key) Then Continue For
+            If kvp_hole.Value Is Nothing Then Continue For
             ' A hole is included when its center lies in the rectangle, even if part of its
             ' circle lies outside.
             If Not rect.Contains(kvp_hole.Value.CenterPoint) Then Continue For
@@ -428,6 +429,6 @@ Public Class RingSetHolesToggleClickSelectionLayer
             End If
         End If
 
-        SelectedHoles.AddRange(holesInRectangle)
+        SelectedHoles.AddRange(holesInRectangle.Where(Function(h) Not SelectedHoles.Contains(h)).ToList())
     End Sub
 End Class
