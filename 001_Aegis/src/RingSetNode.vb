@@ -111,7 +111,7 @@ Public Class RingSetNode
             Dim lineNode As New RingSetReferenceLineNode(RingSet.ReferenceLine, _project, RingSet)
             ' A reference line that is also one of the project's polylines keeps its own
             ' visibility. Only a line owned by this set takes the node's state.
-            If Not _project.ContainsPolyline(RingSet.ReferenceLine) Then
+            If _project Is Nothing OrElse Not _project.ContainsPolyline(RingSet.ReferenceLine) Then
                 lineNode.Visible = Visible
             End If
             add(lineNode)
@@ -185,10 +185,12 @@ Public Class RingSetNode
             Return RingSet.Visible
         End Get
         Set(ByVal value As Boolean)
-            ' Hiding or showing the set also hides or shows its reference line, and Update
-            ' redraws the node.
+            ' Hiding or showing the set also hides or shows a reference line owned by this set,
+            ' and Update redraws the node.
             RingSet.Visible = value
-            RingSet.ReferenceLine.Visible = value
+            If RingSet.ReferenceLine IsNot Nothing AndAlso (_project Is Nothing OrElse Not _project.ContainsPolyline(RingSet.ReferenceLine)) Then
+                RingSet.ReferenceLine.Visible = value
+            End If
             Update()
 
         End Set
@@ -397,7 +399,7 @@ Public Class RingSetNode
 
             ' In debug mode a second reference-line item is added that checks only
             ' AllowMenuEnable and ignores locked holes.
-            If _project.GlobalSettings.Debug Then
+            If _project?.GlobalSettings IsNot Nothing AndAlso _project.GlobalSettings.Debug Then
                 ml.Add(New ISupportsActions.Action(CHANGE_REFERENCE_LINE_COMMAND, CHANGE_REFERENCE_LINE_COMMAND, False, GetMenuImage(Nothing, AllowMenuEnable), AllowMenuEnable, False))
             End If
 
