@@ -94,10 +94,11 @@ Public Class RingViewDisplaySettings : Implements INotifyPropertyChanged : Imple
     Private m_ToeCircleOverlayDisplaySettings As CircleOverlayDisplaySettings
     Public Const PI_TOE_CIRCLE_OVERLAY_DISPLAY_SETTINGS As String = "ToeCircleOverlayDisplaySettings"
     ''' <summary>
-    ''' Not created on read: returns Nothing until a value is assigned.
+    ''' Created on first read without raising PropertyChanged.
     ''' </summary>
     Public Property ToeCircleOverlayDisplaySettings() As CircleOverlayDisplaySettings
         Get
+            If m_ToeCircleOverlayDisplaySettings Is Nothing Then m_ToeCircleOverlayDisplaySettings = New CircleOverlayDisplaySettings()
             Return m_ToeCircleOverlayDisplaySettings
         End Get
         Set(ByVal value As CircleOverlayDisplaySettings)
@@ -114,6 +115,7 @@ Public Class RingViewDisplaySettings : Implements INotifyPropertyChanged : Imple
     Public Const PI_COLLAR_CIRCLE_OVERLAY_DISPLAY_SETTINGS As String = "CollarCircleOverlayDisplaySettings"
     Public Property CollarCircleOverlayDisplaySettings() As CircleOverlayDisplaySettings
         Get
+            If m_CollarCircleOverlayDisplaySettings Is Nothing Then m_CollarCircleOverlayDisplaySettings = New CircleOverlayDisplaySettings()
             Return m_CollarCircleOverlayDisplaySettings
         End Get
         Set(ByVal value As CircleOverlayDisplaySettings)
@@ -127,6 +129,7 @@ Public Class RingViewDisplaySettings : Implements INotifyPropertyChanged : Imple
     Public Const PI_OVERLAY_POINTS_DISPLAY_SETTINGS As String = "OverlayPointsDisplaySettings"
     Public Property OverlayPointsDisplaySettings() As OverlayPointsDisplaySettings
         Get
+            If m_OverlayPointsDisplaySettings Is Nothing Then m_OverlayPointsDisplaySettings = New OverlayPointsDisplaySettings()
             Return m_OverlayPointsDisplaySettings
         End Get
         Set(ByVal value As OverlayPointsDisplaySettings)
@@ -165,12 +168,13 @@ Public Class RingViewDisplaySettings : Implements INotifyPropertyChanged : Imple
     End Property
 
     ''' <summary>
-    ''' Not created on read: returns Nothing until a value is assigned.
+    ''' Created on first read without raising PropertyChanged.
     ''' </summary>
     Private m_BacksightPointSettings As RingViewBacksightPointSettings
     Public Const PI_BACK_SIGHT_POINT_SETTINGS As String = "BacksightPointSettings"
     Public Property BacksightPointSettings() As RingViewBacksightPointSettings
         Get
+            If m_BacksightPointSettings Is Nothing Then m_BacksightPointSettings = New RingViewBacksightPointSettings()
             Return m_BacksightPointSettings
         End Get
         Set(ByVal value As RingViewBacksightPointSettings)
