@@ -148,6 +148,7 @@ Public Class RingViewDisplaySettingsSection
     Private Sub GridSettings_PropertyChanged(sender As Object, e As EventArgs)
         ' Grid lines on selects Grid; off restores the remembered overlay. Setting SelectedIndex
         ' raises SelectedIndexChanged, which writes the choice back to the settings.
+        If displaySettings.GridDisplaySettings.ShowGridLines = (displaySettings.GridOverlayToDisplay = SettingsEnumerations.GridType.Grid) Then Return
         cbo_grid_type.SelectedIndex = CInt(If(displaySettings.GridDisplaySettings.ShowGridLines, SettingsEnumerations.GridType.Grid, _lastGridOverlaySetting))
     End Sub
 
