@@ -150,11 +150,16 @@ Public NotInheritable Class RingViewDrawer
 
                 ' The background box is filled before the text, so the label stays readable
                 ' over hole and charge lines.
-                g.FillRectangle(New SolidBrush(background_color), xOrigin.X, xOrigin.Y, textSize.Width, textSize.Height)
+                Using background_brush As New SolidBrush(background_color)
+                    g.FillRectangle(background_brush, xOrigin.X, xOrigin.Y, textSize.Width, textSize.Height)
+                End Using
 
-                g.DrawString(ms.ToString(), timingFontSegment, New SolidBrush(timing_font_color), xOrigin)
+                Using font_brush As New SolidBrush(timing_font_color)
+                    g.DrawString(ms.ToString(), timingFontSegment, font_brush, xOrigin)
+                End Using
                 g.ResetTransform()
                 g.Restore(gs)
+                timingFontSegment.Dispose()
             End If
         Next
 
@@ -315,10 +320,15 @@ Public NotInheritable Class RingViewDrawer
             ' the label is vertically centred on its anchor.
             Dim xOrigin As PointF = New PointF(points(0).X + new_timingoffset.X + offsetFromHolePoint.X, -points(0).Y - textSize.Height / 2 - new_timingoffset.Y - offsetFromHolePoint.Y)
 
-            g.FillRectangle(New SolidBrush(background_color), xOrigin.X, xOrigin.Y, textSize.Width, textSize.Height)
-            g.DrawString(ms, timingFontSegment, New SolidBrush(timing_font_color), xOrigin)
+            Using background_brush As New SolidBrush(background_color)
+                g.FillRectangle(background_brush, xOrigin.X, xOrigin.Y, textSize.Width, textSize.Height)
+            End Using
+            Using font_brush As New SolidBrush(timing_font_color)
+                g.DrawString(ms, timingFontSegment, font_brush, xOrigin)
+            End Using
             g.ResetTransform()
             g.Restore(gs)
+            timingFontSegment.Dispose()
 
         Next
     End Sub
@@ -1052,8 +1062,8 @@ Public NotInheritable Class RingViewDrawer
             Dim hp() As PointF = hole_tuple.Item1.Points.ToArray
             transformation_matrix.TransformPoints(hp)
             Dim Hole As UUBase.Common.Core.Hole = DirectCast(hole_tuple.Item1.AssociatedObject, UUBase.Common.Core.Hole)
-            Dim format = String.Format("F{0}", hole_angle_rounding_precision)
-            hole_angle_text = String.Format("{0}", rotation_convention.ConvertRotationRadianToRotationFormat(UUBase.Common.Core.HoleExtensions.CalculateRotationAngle(Hole), False, Nothing, False))
+            Dim angle_rounding As New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.RoundToNearest, 10.0 ^ (-hole_angle_rounding_precision))
+            hole_angle_text = String.Format("{0}", rotation_convention.ConvertRotationRadianToRotationFormat(UUBase.Common.Core.HoleExtensions.CalculateRotationAngle(Hole), False, angle_rounding, False))
 
             If hp(0).X > hp(1).X Then
                 Array.Reverse(hp)
@@ -1119,7 +1129,7 @@ Public NotInheritable Class RingViewDrawer
         For Each hole As Tuple(Of PolylineF, Single) In holes
             Dim toe As PointF = hole.Item1.Points.Last
             Using gpn As New Pen(Brushes.Green, 0.025)
-                Dim rad As Single = radius
+                Dim rad As Single = radius * radius_scale
                 g.DrawSafeEllipse(gpn, toe.X - rad, toe.Y - rad, 2 * rad, 2 * rad)
             End Using
         Next
@@ -1328,9 +1338,10 @@ Public NotInheritable Class RingViewDrawer
     ''' The pen width is style.Thickness in the current graphics units.
     ''' </summary>
     Private Shared Sub DrawBoundingRectangle(graphics As Graphics, x As Single, y As Single, width As Single, height As Single, style As UUBase.Common.ObjectStyles.LineStyle2)
-        Dim pn As New Pen(style.Color, style.Thickness)
-        pn.DashStyle = style.DashStyle
-        graphics.DrawSafeRectangle(pn, Convert.ToSingle(x), Convert.ToSingle(y), Convert.ToSingle(width), Convert.ToSingle(height))
+        Using pn As New Pen(style.Color, style.Thickness)
+            pn.DashStyle = style.DashStyle
+            graphics.DrawSafeRectangle(pn, Convert.ToSingle(x), Convert.ToSingle(y), Convert.ToSingle(width), Convert.ToSingle(height))
+        End Using
     End Sub
 
     ''' <summary>
