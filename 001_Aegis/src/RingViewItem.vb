@@ -77,7 +77,7 @@ Public Class RingViewItem
     End Property
 
     Public Const SHOW_HOLES_PROPERTY_IDENTIFIER As String = "ShowHoles"
-    Protected _showHoles As Boolean
+    Protected _showHoles As Boolean = True
     Public Property ShowHoles As Boolean
         Get
             Return _showHoles
@@ -1782,7 +1782,7 @@ Public Class RingViewItem
 
         With _ringView
 
-            .ShowPlanOverlay = _showHoles
+            .ShowHoles = _showHoles
             .HoleScale = _HoleScale
             .HoleColor = _HoleLineColor
             .HoleLineStyle = _HoleLineStyle
@@ -1912,7 +1912,7 @@ Public Class RingViewItem
         ' Metric keeps a multiplier of 1. Imperial uses the length of one meter in feet, about
         ' 3.28084.
         _section2d.ScaleMultipler = If(isMetric, 1.0, UUBase.Common.Math.Units.Length.Convert(1.0, UUBase.Common.Math.Units.Length.Unit.Meter, UUBase.Common.Math.Units.Length.Unit.Foot))
-        _section2d.ShowScale = _ShowScale
+        _section2d.ShowScale = ShowScale
         _section2d.OverlayGrid = SectionRenderer2D.GridOverlyType.ElevationGrid
         Dim ringView As RingRenderer2D = CType(_section2d, RingRenderer2D)
 
@@ -2301,7 +2301,7 @@ Public Class RingViewItem
             ' the live renderer. The _adjacentRings field keeps the list from the last build.
             If String.Equals(propertyName, NameOf(Aegis.RingViewItemDisplaySettings.AdjacentRingSettings)) Then
                 Dim ringRendererInstance = TryCast(_section2d, RingRenderer2D)
-                If ringRendererInstance IsNot Nothing Then
+                If ringRendererInstance IsNot Nothing AndAlso _scenario IsNot Nothing Then
                     ringRendererInstance.AdjacentRings = HoleLayoutControl.FindAdjacentRings(_ring, _scenario.RingSets, DisplaySettings.AdjacentRingSettings.AdjacentRingTolerance)
                 End If
             End If
