@@ -6,7 +6,8 @@ Public Class RingViewItemDisplaySettingsSection : Inherits AbstractTreeBasedOpti
     Private m_PrimingPointSettingsSection As PrimingPointDisplaySettingsSection
     ''' <summary>
     ''' Last overlay chosen other than Grid, so the combo can return to it when grid lines are
-    ''' switched off. Until one is chosen it holds the zero value of GridType.
+    ''' switched off. Until one is chosen it holds the stored overlay, or the zero value of
+    ''' GridType when the stored overlay is Grid.
     ''' </summary>
     Private m_LastGridType As SettingsEnumerations.GridType
 
@@ -44,6 +45,9 @@ Public Class RingViewItemDisplaySettingsSection : Inherits AbstractTreeBasedOpti
 #Region " methods "
     Private Sub BindItemData()
         Me.cbo_grid_type.Initialize(GetType(SettingsEnumerations.GridType), Me.m_RingViewItemDisplaySettings.GridOverlayToDisplay, 0)
+        If Me.m_RingViewItemDisplaySettings.GridOverlayToDisplay <> SettingsEnumerations.GridType.Grid Then
+            Me.m_LastGridType = Me.m_RingViewItemDisplaySettings.GridOverlayToDisplay
+        End If
 
         AddHandler Me.cbo_grid_type.SelectedIndexChanged, AddressOf HandleOverlaysChanged
         AddHandler Me.m_RingViewItemDisplaySettings.GridSettings.PropertyChanged, AddressOf RingView_Overlays_PropertyChanged
