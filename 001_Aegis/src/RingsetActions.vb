@@ -87,7 +87,7 @@ Public Module RingsetActions
                         ' True burden is measured horizontally along the ring's plane normal, with
                         ' Z dropped, from the previous ring's plane. The new point on that line is
                         ' carried back onto the reference line to get the parameter.
-                        If (re.ReferencePoint IsNot Nothing) AndAlso (re.getPlane IsNot Nothing) AndAlso (GetPreviousRing(rs, re).getPlane IsNot Nothing) Then
+                        If (re.ReferencePoint IsNot Nothing) AndAlso (re.getPlane IsNot Nothing) AndAlso (GetPreviousRing(rs, re) IsNot Nothing) AndAlso (GetPreviousRing(rs, re).getPlane IsNot Nothing) Then
 
                             Dim direction_line As New UUBase.Common.Math.Geometry.Line(re.ReferencePoint, New UUBase.Common.Math.Geometry.Vector3(re.getPlane.normal.X, re.getPlane.normal.Y, 0.0))
                             Dim barrier_point As UUBase.Common.Math.Geometry.Point3 = UUBase.Common.Math.Geometry.Intersections.LineIntersectionPoint(GetPreviousRing(rs, re).getPlane, direction_line)
@@ -131,6 +131,7 @@ Public Module RingsetActions
                     If trueBurden Then
                         ' The same horizontal construction as the previous-burden case, measured
                         ' against the next ring's plane.
+                        If GetNextRing(rs, re) Is Nothing Then Exit Sub
                         Dim direction_line As New UUBase.Common.Math.Geometry.Line(re.ReferencePoint, New UUBase.Common.Math.Geometry.Vector3(re.getPlane.normal.X, re.getPlane.normal.Y, 0.0))
                         Dim barrier_point As UUBase.Common.Math.Geometry.Point3 = UUBase.Common.Math.Geometry.Intersections.LineIntersectionPoint(GetNextRing(rs, re).getPlane, direction_line)
                         Dim new_point As UUBase.Common.Math.Geometry.Point3 = New UUBase.Common.Math.Geometry.Line(barrier_point, re.ReferencePoint).getPointAt(value)
