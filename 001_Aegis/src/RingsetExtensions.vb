@@ -344,8 +344,12 @@ Public Module RingsetExtensions
             Throw New ArgumentException("Aegis.GetIndex(): Ringentity can not be NULL.")
         End If
 
-        ' A ring that is already in the set sits at its own parameter, and equal values do not
-        ' stop the scan. So the result is the position just after that ring.
+        ' A ring that is already in the set returns its own position. Any other ring returns the
+        ' position where it would be inserted.
+        Dim own_idx = rs.RingEntities.IndexOf(re)
+        If own_idx >= 0 Then
+            Return own_idx
+        End If
         Return rs.GetIndex(re.ReferenceLineParameter)
 
     End Function
