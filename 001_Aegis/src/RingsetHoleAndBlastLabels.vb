@@ -27,6 +27,7 @@ Public Class RingsetHoleAndBlastLabels
             ' Reassigning the same style returns here, so its PropertyChanged handler is never
             ' attached twice and no redraw is raised.
             If Equals(value, _DisplayStyle) Then Exit Property
+            If _DisplayStyle IsNot Nothing Then RemoveHandler _DisplayStyle.PropertyChanged, AddressOf OnDisplayStylePropertyChanged
             _DisplayStyle = value
             If _DisplayStyle IsNot Nothing Then
                 ' Edits to the style's own properties then reach OnDisplayStylePropertyChanged
@@ -220,28 +221,32 @@ Public Class RingsetHoleAndBlastLabels
         End If
 
         blastsFormat = New StringFormat
-        blastsFormat.LineAlignment = StringAlignment.Center
-        blastsFormat.Alignment = StringAlignment.Center
-        ' Without units the names come as one comma-separated line, which wraps to the hole
-        ' width.
-        blastsTextContent = GetFormattedBlastsLabelContent(drillHole, False)
+        Try
+            blastsFormat.LineAlignment = StringAlignment.Center
+            blastsFormat.Alignment = StringAlignment.Center
+            ' Without units the names come as one comma-separated line, which wraps to the hole
+            ' width.
+            blastsTextContent = GetFormattedBlastsLabelContent(drillHole, False)
 
-        If DisplayStyle.HoleLabelPosition = RingsetHoleAndBlastLabelsDisplaySettings.LabelPosition.Inside Then
-            ' Measured with wrapping at the rectangle width. Text is drawn only when its
-            ' wrapped height fits strictly inside; otherwise it is omitted, not clipped. For
-            ' example, radius 6 gives a 12 x 6 half box, so text 6 or more high is skipped.
-            holeBlastsSize = g.MeasureString(blastsTextContent, DisplayStyle.HoleBlastsTextStyle.TextFont, CInt(holeBlastsRect.Width))
-            If Not holeBlastsSize.Height < holeBlastsRect.Height Then Exit Sub
-            Using b As New SolidBrush(DisplayStyle.HoleBlastsTextStyle.TextColor)
-                g.DrawString(blastsTextContent, DisplayStyle.HoleBlastsTextStyle.TextFont, b, holeBlastsRect, blastsFormat)
-            End Using
-        Else
-            holeBlastsSize = g.MeasureString(blastsTextContent, DisplayStyle.HoleBlastsTextStyle.TextFont, CInt(holeRect.Width))
-            If Not holeBlastsSize.Height < holeRect.Height Then Exit Sub
-            Using b As New SolidBrush(DisplayStyle.HoleBlastsTextStyle.TextColor)
-                g.DrawString(blastsTextContent, DisplayStyle.HoleBlastsTextStyle.TextFont, b, holeRect, blastsFormat)
-            End Using
-        End If
+            If DisplayStyle.HoleLabelPosition = RingsetHoleAndBlastLabelsDisplaySettings.LabelPosition.Inside Then
+                ' Measured with wrapping at the rectangle width. Text is drawn only when its
+                ' wrapped height fits strictly inside; otherwise it is omitted, not clipped. For
+                ' example, radius 6 gives a 12 x 6 half box, so text 6 or more high is skipped.
+                holeBlastsSize = g.MeasureString(blastsTextContent, DisplayStyle.HoleBlastsTextStyle.TextFont, CInt(holeBlastsRect.Width))
+                If Not holeBlastsSize.Height < holeBlastsRect.Height Then Exit Sub
+                Using b As New SolidBrush(DisplayStyle.HoleBlastsTextStyle.TextColor)
+                    g.DrawString(blastsTextContent, DisplayStyle.HoleBlastsTextStyle.TextFont, b, holeBlastsRect, blastsFormat)
+                End Using
+            Else
+                holeBlastsSize = g.MeasureString(blastsTextContent, DisplayStyle.HoleBlastsTextStyle.TextFont, CInt(holeRect.Width))
+                If Not holeBlastsSize.Height < holeRect.Height Then Exit Sub
+                Using b As New SolidBrush(DisplayStyle.HoleBlastsTextStyle.TextColor)
+                    g.DrawString(blastsTextContent, DisplayStyle.HoleBlastsTextStyle.TextFont, b, holeRect, blastsFormat)
+                End Using
+            End If
+        Finally
+            blastsFormat.Dispose()
+        End Try
 
     End Sub
 
@@ -260,14 +265,14 @@ Public Class RingsetHoleAndBlastLabels
         ' This is where an above-hole blast label would start, computed here only to stack the
         ' ID on top of it.
         Dim blastsLocation = New PointF(holeCenter.CenterPoint.X - blastsSize.Width / 2,
-                                        holeCenter.CenterPoint.Y - holeCenter.Radius - blastsSize.Height)
+                                        holeCenter.CenterPoint.Y - holeCenter.Radius - blastsSize.Height - 5)
         holeIdSize = g.MeasureString(drillHole.Id, DisplayStyle.HoleIDTextStyle.TextFont)
 
         startLocationX = holeCenter.CenterPoint.X - (holeIdSize.Width / 2)
         startLocationY = blastsLocation.Y - holeIdSize.Height
 
         ' With blasts elsewhere, the ID sits directly on the hole's top edge.
-        If DisplayStyle.BlastsLabelPosition <> RingsetHoleAndBlastLabelsDisplaySettings.LabelPosition.Above Then
+        If Not DisplayStyle.ShowBlastsLabel OrElse DisplayStyle.BlastsLabelPosition <> RingsetHoleAndBlastLabelsDisplaySettings.LabelPosition.Above Then
             startLocationY = holeCenter.CenterPoint.Y - holeCenter.Radius - holeIdSize.Height
         End If
 
@@ -306,7 +311,7 @@ Public Class RingsetHoleAndBlastLabels
         Dim holeRect As RectangleF
         Dim centerFormat As StringFormat
 
-        If DisplayStyle.HoleBlastsTextStyle.FontSize < 1 Then Exit Sub
+        If DisplayStyle.HoleIDTextStyle.FontSize < 1 Then Exit Sub
 
         ' The upper half of the hole's box, leaving the lower half for an inside blast label.
         holeLabelRect = New RectangleF(New PointF(holeCenter.CenterPoint.X - holeCenter.Radius, holeCenter.CenterPoint.Y - holeCenter.Radius),
@@ -323,22 +328,26 @@ Public Class RingsetHoleAndBlastLabels
         End If
 
         centerFormat = New StringFormat
-        centerFormat.LineAlignment = StringAlignment.Center
-        centerFormat.Alignment = StringAlignment.Center
+        Try
+            centerFormat.LineAlignment = StringAlignment.Center
+            centerFormat.Alignment = StringAlignment.Center
 
-        If DisplayStyle.BlastsLabelPosition = RingsetHoleAndBlastLabelsDisplaySettings.LabelPosition.Inside Then
-            holeLabelSize = g.MeasureString(drillHole.Id, DisplayStyle.HoleIDTextStyle.TextFont, CInt(holeLabelRect.Width))
-            If Not holeLabelSize.Height < holeLabelRect.Height Then Exit Sub
-            Using b As New SolidBrush(DisplayStyle.HoleIDTextStyle.TextColor)
-                g.DrawString(drillHole.Id, DisplayStyle.HoleIDTextStyle.TextFont, b, holeLabelRect, centerFormat)
-            End Using
-        Else
-            holeLabelSize = g.MeasureString(drillHole.Id, DisplayStyle.HoleIDTextStyle.TextFont, CInt(holeRect.Width))
-            If Not holeLabelSize.Height < holeRect.Height Then Exit Sub
-            Using b As New SolidBrush(DisplayStyle.HoleIDTextStyle.TextColor)
-                g.DrawString(drillHole.Id, DisplayStyle.HoleIDTextStyle.TextFont, b, holeRect, centerFormat)
-            End Using
-        End If
+            If DisplayStyle.BlastsLabelPosition = RingsetHoleAndBlastLabelsDisplaySettings.LabelPosition.Inside Then
+                holeLabelSize = g.MeasureString(drillHole.Id, DisplayStyle.HoleIDTextStyle.TextFont, CInt(holeLabelRect.Width))
+                If Not holeLabelSize.Height < holeLabelRect.Height Then Exit Sub
+                Using b As New SolidBrush(DisplayStyle.HoleIDTextStyle.TextColor)
+                    g.DrawString(drillHole.Id, DisplayStyle.HoleIDTextStyle.TextFont, b, holeLabelRect, centerFormat)
+                End Using
+            Else
+                holeLabelSize = g.MeasureString(drillHole.Id, DisplayStyle.HoleIDTextStyle.TextFont, CInt(holeRect.Width))
+                If Not holeLabelSize.Height < holeRect.Height Then Exit Sub
+                Using b As New SolidBrush(DisplayStyle.HoleIDTextStyle.TextColor)
+                    g.DrawString(drillHole.Id, DisplayStyle.HoleIDTextStyle.TextFont, b, holeRect, centerFormat)
+                End Using
+            End If
+        Finally
+            centerFormat.Dispose()
+        End Try
 
     End Sub
 
@@ -362,7 +371,7 @@ Public Class RingsetHoleAndBlastLabels
         ' The blasts then start at cy - 7, just under the ID.
         startLocationY = holeCenter.CenterPoint.Y - (totalHeight / 2 - holeIDSize.Height) - holeIDSize.Height
 
-        If DisplayStyle.BlastsLabelPosition <> RingsetHoleAndBlastLabelsDisplaySettings.LabelPosition.Right Then
+        If Not DisplayStyle.ShowBlastsLabel OrElse String.IsNullOrEmpty(blastsText) OrElse DisplayStyle.BlastsLabelPosition <> RingsetHoleAndBlastLabelsDisplaySettings.LabelPosition.Right Then
             ' Alone on this side, the ID is centred vertically on the hole.
             startLocationY = holeCenter.CenterPoint.Y - holeIDSize.Height / 2
         End If
@@ -393,7 +402,7 @@ Public Class RingsetHoleAndBlastLabels
         ' gives cy - (21 - 14) = cy - 7.
         startLocationY = holeCenter.CenterPoint.Y - (totalHeight / 2 - holeIDSize.Height)
 
-        If DisplayStyle.HoleLabelPosition <> RingsetHoleAndBlastLabelsDisplaySettings.LabelPosition.Right Then
+        If Not DisplayStyle.ShowHoleIDLabel OrElse DisplayStyle.HoleLabelPosition <> RingsetHoleAndBlastLabelsDisplaySettings.LabelPosition.Right Then
             ' Alone on this side, the blasts are centred vertically on the hole.
             startLocationY = holeCenter.CenterPoint.Y - holeBlastsSize.Height / 2
         End If
@@ -425,7 +434,7 @@ Public Class RingsetHoleAndBlastLabels
         ' hole.
         startLocationY = holeCenter.CenterPoint.Y - (totalHeight / 2 - holeIDSize.Height) - holeIDSize.Height
 
-        If DisplayStyle.BlastsLabelPosition <> RingsetHoleAndBlastLabelsDisplaySettings.LabelPosition.Left Then
+        If Not DisplayStyle.ShowBlastsLabel OrElse String.IsNullOrEmpty(blastsText) OrElse DisplayStyle.BlastsLabelPosition <> RingsetHoleAndBlastLabelsDisplaySettings.LabelPosition.Left Then
             startLocationY = holeCenter.CenterPoint.Y - holeIDSize.Height / 2
         End If
 
@@ -459,7 +468,7 @@ Public Class RingsetHoleAndBlastLabels
         ' Placed under the ID in the shared left-side block, as on the right side.
         startLocationY = holeCenter.CenterPoint.Y - (holeLabelMaxHeight / 2 - holeIDSize.Height)
 
-        If DisplayStyle.HoleLabelPosition <> RingsetHoleAndBlastLabelsDisplaySettings.LabelPosition.Left Then
+        If Not DisplayStyle.ShowHoleIDLabel OrElse DisplayStyle.HoleLabelPosition <> RingsetHoleAndBlastLabelsDisplaySettings.LabelPosition.Left Then
             startLocationY = holeCenter.CenterPoint.Y - holeBlastsSize.Height / 2
         End If
 
