@@ -68,7 +68,7 @@ Public Class RingsetHoleTimingLabelDisplayStyle
     ''' </summary>
     Private _holeLabelPosition As LabelPosition
 
-    Public Const PI_HOLE_LABEL_POSITION As String = "HoleNameLabelPosition"
+    Public Const PI_HOLE_LABEL_POSITION As String = "HoleLabelPosition"
 
     Public Property HoleLabelPosition() As LabelPosition
         Get
