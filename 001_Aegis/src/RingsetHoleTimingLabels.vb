@@ -41,6 +41,9 @@ Public Class RingsetHoleTimingLabels
             ' Object.Equals on the references, so assigning the current style again does nothing
             ' and adds no second handler.
             If Equals(value, _DisplayStyle) = False Then
+                If _DisplayStyle IsNot Nothing Then
+                    RemoveHandler _DisplayStyle.PropertyChanged, AddressOf OnStylePropertyChanged
+                End If
                 _DisplayStyle = value
 
                 ' Nothing may be assigned; the next read of the getter replaces it with a default
@@ -288,6 +291,7 @@ Public Class RingsetHoleTimingLabels
                         End Using
                     End If
                 End If
+                Call sf.Dispose()
             End If
         End If
     End Sub
@@ -371,8 +375,8 @@ Public Class RingsetHoleTimingLabels
 
     ''' <summary>
     ''' ID above the hole. When the delays are also above, the ID sits on top of the delay block
-    ''' measured here. Example: centre Y 200, radius 10, delays height 30, ID height 14 give ID top
-    ''' Y = 200 - 10 - 30 - 14 = 146.
+    ''' measured here. Example: centre Y 200, radius 10, delays height 30, 5 px gap, ID height 14
+    ''' give ID top Y = 200 - 10 - 30 - 5 - 14 = 141.
     ''' </summary>
     Private Sub RingsetHoleTimingLabels_DrawHoleIDLabelAbove(ByVal gr As Graphics, ByVal h_ As Hole, ByVal sh As ScreenHole, ByVal viewport As Viewport)
         If DisplayStyle.ShowHoleIDLabel AndAlso DisplayStyle.HoleIDTextStyle.FontSize >= 1.0F Then
@@ -389,7 +393,7 @@ Public Class RingsetHoleTimingLabels
             txt = String.Join(Environment.NewLine, txts)
 
             Dim sz = gr.MeasureString(txt, DisplayStyle.HoleDelaysTextStyle.TextFont)
-            Dim txtLoc = New PointF(sh.CenterPoint.X - sz.Width / 2, sh.CenterPoint.Y - sh.Radius - sz.Height)
+            Dim txtLoc = New PointF(sh.CenterPoint.X - sz.Width / 2, sh.CenterPoint.Y - sh.Radius - sz.Height - 5.0F)
 
             Dim holeIDSz = gr.MeasureString(h_.Id, DisplayStyle.HoleIDTextStyle.TextFont)
             Dim holeIDLocX As Single = sh.CenterPoint.X - holeIDSz.Width / 2
@@ -436,7 +440,7 @@ Public Class RingsetHoleTimingLabels
         Dim sf As StringFormat
         Dim sz As SizeF
 
-        If DisplayStyle.HoleDelaysTextStyle.FontSize >= 1.0 Then
+        If DisplayStyle.HoleIDTextStyle.FontSize >= 1.0 Then
             rect = New RectangleF(New PointF(sh.CenterPoint.X - sh.Radius, sh.CenterPoint.Y - sh.Radius), New SizeF(2 * sh.Radius, sh.Radius))
             textRect = New RectangleF(New PointF(sh.CenterPoint.X - sh.Radius, sh.CenterPoint.Y - sh.Radius), New SizeF(2 * sh.Radius, 2 * sh.Radius))
 
@@ -462,6 +466,7 @@ Public Class RingsetHoleTimingLabels
                         End Using
                     End If
                 End If
+                Call sf.Dispose()
             End If
         End If
     End Sub
