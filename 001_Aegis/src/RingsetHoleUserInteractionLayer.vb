@@ -263,6 +263,7 @@ Public Class RingsetHoleUserInteractionLayer
 			' If we are not adding new selected holes or providing a selection union, clear old selected
 			If SelectedHoles.Count > 0 Then SelectedHoles.Clear()
 		End If
+		newlySelectedHoles.RemoveAll(Function(h) SelectedHoles.Contains(h))
 		SelectedHoles.AddRange(newlySelectedHoles)
 
 	End Sub
