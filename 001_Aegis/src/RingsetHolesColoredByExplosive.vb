@@ -149,8 +149,14 @@ Public Class RingsetHolesColoredByExplosive
                 ' throws; 0.4 gives alpha 102.
                 bgColor = Color.FromArgb(CInt(Settings.ExplosiveHoleBackgroundOpacity * 255), hole.Charges(0).Explosive.Color)
             Else
-                ' Only the colour's RGB is kept, and its alpha is replaced by the opacity setting.
-                bgColor = Color.FromArgb(CInt(Settings.ExplosiveHoleBackgroundOpacity * 255), HoleExp2Holespace2(hole, plane))
+                ' A transparent colour stays transparent; otherwise only the colour's RGB is kept,
+                ' and its alpha is replaced by the opacity setting.
+                Dim spaceColor As Color = HoleExp2Holespace2(hole, plane)
+                If spaceColor.A = 0 Then
+                    bgColor = Color.Transparent
+                Else
+                    bgColor = Color.FromArgb(CInt(Settings.ExplosiveHoleBackgroundOpacity * 255), spaceColor)
+                End If
             End If
         End If
         Using holeBackground As New SolidBrush(bgColor)
@@ -213,7 +219,7 @@ Public Class RingsetHolesColoredByExplosive
         If interptList.Count <> 1 Then Return Color.Transparent
         Dim internptZ As Point3 = interptList(0)
         Dim distRange As Double = hole.Polyline.getProjectionComponent(internptZ)
-        Dim chgOnIntrpt As Charge = hole.Charges.Where(Function(c) c.From >= distRange AndAlso c.To <= distRange).FirstOrDefault
+        Dim chgOnIntrpt As Charge = hole.Charges.Where(Function(c) c.From <= distRange AndAlso c.To >= distRange).FirstOrDefault
         If chgOnIntrpt IsNot Nothing Then Return chgOnIntrpt.Explosive.Color
         '如果和任意一个炸药区间没有交点，则查询最近的点
         Dim minDist As Double = Double.PositiveInfinity
