@@ -61,11 +61,7 @@ Public Class RingsetHolesColoredByExplosiveDrawingSettings
     End Enum
 
     Private _ExplosiveHoleDrawingMode As HoleDrawStyle
-    ''' <summary>
-    ''' The event name differs from the property name, so listeners must compare against this
-    ''' constant.
-    ''' </summary>
-    Public Const PI_AVAILABLE_HOLE_DRAWING_MODE As String = "AvailableHoleDrawingMode"
+    Public Const PI_AVAILABLE_HOLE_DRAWING_MODE As String = "ExplosiveHoleDrawingMode"
     Public Property ExplosiveHoleDrawingMode As HoleDrawStyle
         Get
             Return _ExplosiveHoleDrawingMode
