@@ -65,6 +65,7 @@ Public Class RingsetHolesColoredByMultiBlast
         Set(value As RingsetHolesColoredByMultiBlastDrawingSettings)
             ' Assigning the same instance neither re-attaches the handler nor raises a change.
             If Not Object.Equals(value, _settings) Then
+                If Not _settings Is Nothing Then RemoveHandler _settings.PropertyChanged, AddressOf OnSettingsPropertyChanged
                 _settings = value
                 If Not _settings Is Nothing Then AddHandler _settings.PropertyChanged, AddressOf OnSettingsPropertyChanged
                 OnPropertyChanged(PI_SETTINGS)
