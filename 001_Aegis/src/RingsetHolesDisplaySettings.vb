@@ -43,6 +43,7 @@ Public Class RingsetHolesDisplaySettings
             _selectedHoleDrawingMode = value
             OnPropertyChanged(PI_SELECTED_HOLE_DRAWING_MODE)
             OnPropertyChanged(PI_IS_COLOR_BY_BLAST_SELECTED)
+            OnPropertyChanged(PI_IS_COLOR_BY_EXPLOSIVE_SELECTED)
         End Set
     End Property
 
