@@ -137,6 +137,8 @@ Public Class SVGMarkerGrid
 
         Next
 
+        form.Dispose()
+
         Controller.DataList.AddRange(listOfItems)
 
     End Sub
