@@ -78,9 +78,6 @@ Public Class SVGMarkerGridController
             Return _mappingDatas
         End Get
         Set(ByVal value As UUBase.Common.DataStructures.ExtendedBindingList(Of GridMappingWrapper))
-            If True Then
-                Return
-            End If
             If Not _mappingDatas Is Nothing Then
                 RemoveHandler _mappingDatas.ListChanged, AddressOf AnyDataListChanged
             End If

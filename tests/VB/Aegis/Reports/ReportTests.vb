@@ -158,6 +158,19 @@ Namespace Aegis.Reports
             End Using
         End Sub
 
+        ''' <summary>The report settings' explosive icons grid (IconSettingsSection): the mappings it is set up with are its rows, and a row added in it joins the mappings.</summary>
+        <Fact>
+        Public Sub ExplosiveIconGridShowsTheMappingsAndKeepsAnAddedRow()
+            Dim mappings As New List(Of Global.Aegis.SVGIconMapping) From {New Global.Aegis.SVGIconMapping() With {.ItemID = "ANFO"}}
+            Dim controller As New Global.Aegis.SVGMarkerGridController()
+            controller.SetupMappings(New Global.Aegis.SVGIconMapping(), New Global.Aegis.SVGIconMapping(), mappings)
+            Assert.Equal({Nothing, Nothing, "ANFO"}, controller.DataList.Select(Function(row) row.IconMapping.ItemID))
+
+            Dim added As New Global.Aegis.SVGIconMapping() With {.ItemID = "EMULSION"}
+            controller.DataList.Add(New Global.Aegis.SVGMarkerGridController.GridMappingWrapper(added))
+            Assert.Same(added, mappings.Last())
+        End Sub
+
         <Fact>
         Public Sub TruncatedReportIsRefusedWithWhatWasReadOfIt()
             Dim bytes = BuildReport().ToArray(calmeZo.Aegis.Base.Version.MostRecent)
