@@ -53,6 +53,7 @@ Public Class ScenarioBlastsBackup
 
                             For Each pp In charge.primingPoints
                                 If pp Is Nothing Then Continue For
+                                If Not Me.primeTimes.ContainsKey(pp) Then Return True
                                 ' NaN means no delay. Both sides being NaN counts as unchanged,
                                 ' since a plain NaN <> NaN test would be True.
                                 If Not Double.IsNaN(pp.PrimeTime) Then

@@ -260,6 +260,21 @@ Namespace Aegis.Project
             Assert.Empty(charge.primingPoints)
         End Sub
 
+        ''' <summary>The timing window's check on close (TimingManager, through ScenarioBlastsBackup): a primer added since it opened is a change.</summary>
+        <Fact>
+        Public Sub PrimerAddedSinceTheTimingWindowOpenedIsAChange()
+            Dim ringSet As Global.Aegis.RingSet = Nothing
+            Dim project = NewProjectWithRingSet(ringSet)
+            Dim hole = ringSet.RingEntities(0).Ring.Holes(0)
+            hole.Charges.Clear()
+            hole.Charges.Add(New Charge(hole.Polyline.CloneSection(2.0, 8.0), Explosive, 0.04))
+            Dim backup As New Global.Aegis.ScenarioBlastsBackup(project.ActiveScenario)
+            Assert.False(backup.BlastChanged)
+
+            hole.Charges(0).primingPoints.Add(New PrimingPoint(1, hole.Charges(0), Nothing, Nothing, 1, 1))
+            Assert.True(backup.BlastChanged)
+        End Sub
+
     End Class
 
 End Namespace
