@@ -57,14 +57,14 @@ Public Class ScenarioBlastsCostsTableHeader
 
   Public Overrides Function ToString() As String
     ' Custom header text always wins. Otherwise a Blank column has no caption, and every other
-    ' field shows the same generic caption.
+    ' field shows its own caption.
     If Not String.IsNullOrEmpty(_headerText) Then
       Return _headerText
     Else
       If Value = TableField.Blank Then
         Return String.Empty
       End If
-      Return My.Resources.UI_Strings.str_Cost_Item
+      Return GetScenarioCostItemFromEnum(ColumnValue)
     End If
   End Function
 
