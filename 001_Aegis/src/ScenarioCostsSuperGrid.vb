@@ -162,9 +162,9 @@ Public Class ScenarioCostsSuperGrid
 
         If CostsColumns Is Nothing OrElse CostsColumns.Where(Function(s) s.Property_Identifier = "CostRate").Count > 0 Then
             CostColumn = New GridColumn(My.Resources.UI_Strings.str_Cost1)
-            ' Needs SelectedCost and its AppliedCostModel to be set whenever a Cost column is
-            ' created, because the header shows the currency symbol.
-            CostColumn.HeaderText = String.Format(My.Resources.UI_Strings.str_Cost, SelectedCost.AppliedCostModel.CurrencySymbol)
+            ' The header shows the currency symbol, or none while SelectedCost or its
+            ' AppliedCostModel is not set.
+            CostColumn.HeaderText = String.Format(My.Resources.UI_Strings.str_Cost, If(SelectedCost Is Nothing OrElse SelectedCost.AppliedCostModel Is Nothing, String.Empty, SelectedCost.AppliedCostModel.CurrencySymbol))
             CostColumn.DataPropertyName = "CostRate"
             CostColumn.ResizeMode = ColumnResizeMode.MoveFollowingElements
             CostColumn.EditorType = GetType(DevComponents.DotNetBar.SuperGrid.GridTextBoxXEditControl)
@@ -181,9 +181,9 @@ Public Class ScenarioCostsSuperGrid
 
         If CostsColumns Is Nothing OrElse CostsColumns.Where(Function(s) s.Property_Identifier = "TotalCostOfItem").Count > 0 Then
             TotalColumn = New GridColumn(My.Resources.UI_Strings.str_Total)
-            ' Same requirement as the Cost header: SelectedCost and its AppliedCostModel must be
-            ' set.
-            TotalColumn.HeaderText = String.Format(My.Resources.UI_Strings.str_Total1, SelectedCost.AppliedCostModel.CurrencySymbol)
+            ' Same as the Cost header: the symbol is shown only when SelectedCost and its
+            ' AppliedCostModel are set.
+            TotalColumn.HeaderText = String.Format(My.Resources.UI_Strings.str_Total1, If(SelectedCost Is Nothing OrElse SelectedCost.AppliedCostModel Is Nothing, String.Empty, SelectedCost.AppliedCostModel.CurrencySymbol))
             ' Filtering on Total is turned off; totals are derived values.
             TotalColumn.EnableFiltering = Style.Tbool.False
             TotalColumn.DataPropertyName = "TotalCostOfItem"
@@ -452,7 +452,10 @@ Public Class ScenarioCostsSuperGrid
 
         ' The width of the bold row-count text, plus 20, is passed into the footer markup as the
         ' span width.
-        Dim siz = TextRenderer.MeasureText(String.Format(My.Resources.UI_Strings.str_Rows1, rowCount.ToString), New Font(StromaGrid1.SuperGridControl1.PrimaryGrid.DefaultVisualStyles.FooterStyles.Default.Font, FontStyle.Bold))
+        Dim siz As Size
+        Using boldFont As New Font(StromaGrid1.SuperGridControl1.PrimaryGrid.DefaultVisualStyles.FooterStyles.Default.Font, FontStyle.Bold)
+            siz = TextRenderer.MeasureText(String.Format(My.Resources.UI_Strings.str_Rows1, rowCount.ToString), boldFont)
+        End Using
         Dim rowLostWidth As Integer = siz.Width
 
         Dim cmSymbol As String = If(CostModelAppliedToScenario Is Nothing OrElse CostModelAppliedToScenario.AppliedCostModel Is Nothing, String.Empty, CostModelAppliedToScenario.AppliedCostModel.CurrencySymbol)
@@ -528,7 +531,7 @@ Public Class ScenarioCostsSuperGrid
 
             Dim row As GridRow = TryCast(row_element, GridRow)
             ' Rows hidden by filtering are skipped, so subtotals follow the active filter.
-            If row Is Nothing OrElse Not row.Visible OrElse row.IsDetailRow <> showDetailRows Then
+            If row Is Nothing OrElse Not row.Visible OrElse row.IsRowFilteredOut OrElse row.IsDetailRow <> showDetailRows Then
                 Continue For
             End If
 
