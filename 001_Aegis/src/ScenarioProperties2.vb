@@ -83,8 +83,8 @@ Partial Public Class ScenarioProperties2
     Private Function MessageBeforeQuit() As Windows.Forms.DialogResult
 
         If Not CheckForCustomVariableChanges() AndAlso _
-            _scenario.ID = _command.OriginalScenarioName AndAlso _
-            _scenario.Comments = _command.OriginalScenarioComments Then
+            Me.txt_scenario_name.Text = _command.OriginalScenarioName AndAlso _
+            Me.txtb_description.Text = _command.OriginalScenarioComments Then
 
             ' Nothing differs from the originals, so the close goes ahead without asking.
             Return Windows.Forms.DialogResult.Yes

@@ -119,7 +119,15 @@ Namespace Aegis.MainWindow
         Public Sub ScenarioPropertiesCancelClosesAndKeepsTheScenario()
             Dim scenario = _settings.ActiveProject.ActiveScenario
             Dim window = ScenarioProperties(scenario, "Stope 2", "Blasted in May")
-            Press(window, "btn_cancel")
+            ' The typed name and comment are edits: Cancel asks whether to discard them, and Yes does.
+            Dim asked As Form = Nothing
+            Using ModalDialogs.Answer(Function(f) f.GetType().Name = "MessageBoxForm", Sub(message)
+                                                                                          asked = message
+                                                                                          message.Controls.OfType(Of Button)().Single(Function(b) b.Text.Contains("Yes")).PerformClick()
+                                                                                      End Sub)
+                Press(window, "btn_cancel")
+            End Using
+            Assert.NotNull(asked)
             Assert.True(window.IsDisposed)
             Assert.Equal("Scenario", scenario.ID)
             Assert.True(String.IsNullOrEmpty(scenario.Comments))
