@@ -58,7 +58,7 @@ Public Class ScenarioRingCostTableHeader
 
     Public Overrides Function ToString() As String
         ' Custom header text always wins. Without it, a Blank column has an empty title and
-        ' every other field shares the generic cost item title.
+        ' every other field shows its own field label.
         If Not String.IsNullOrEmpty(_headerText) Then
             Return _headerText
         End If
@@ -67,7 +67,7 @@ Public Class ScenarioRingCostTableHeader
             Return ""
         End If
 
-        Return My.Resources.UI_Strings.str_Cost_Item
+        Return GetScenarioCostItemFromEnum(ColumnValue)
     End Function
 
     '''<summary>
