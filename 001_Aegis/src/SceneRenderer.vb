@@ -153,10 +153,10 @@ Public Class SceneRenderer
             End If
         Next
 
-        If Double.IsInfinity(CalculateSceneBoundingBox.XMax) OrElse
+        If Double.IsInfinity(CalculateSceneBoundingBox.XMin) OrElse
             Double.IsInfinity(CalculateSceneBoundingBox.XMax) OrElse
-            Double.IsInfinity(CalculateSceneBoundingBox.XMax) OrElse
-            Double.IsInfinity(CalculateSceneBoundingBox.XMax) Then
+            Double.IsInfinity(CalculateSceneBoundingBox.YMin) OrElse
+            Double.IsInfinity(CalculateSceneBoundingBox.YMax) Then
             ' Falls back to a finite 2 x 2 box around the origin so ZoomFit still gets a usable
             ' center and scale.
             CalculateSceneBoundingBox = New AxisAlignedBoundingBoxF(-1, 1, -1, 1)
