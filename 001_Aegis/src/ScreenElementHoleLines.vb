@@ -86,8 +86,8 @@ Partial Public Class ScreenElementHoleLines
             polylines.Add(currentHole, getHolePolyline(currentHole, _plane, _viewport))
         Next
 
-        ' Writes the field directly, so no PropertyChanged is raised for the new dictionary.
-        Me._holePolylines = polylines
+        ' Assigned through the property, so PropertyChanged is raised for the new dictionary.
+        Me.HolePolylines = polylines
     End Sub
 
     Protected Function isRingChanged() As Boolean
