@@ -59,13 +59,13 @@ Public Class CompassOverlay
                 ' Scale 2 puts the centre 28 px from the left and bottom edges.
                 lp_center = New PointF(lr_rec.X + 4 + Settings.Scale * 12, lr_rec.Bottom - 4 - Settings.Scale * 12)
             Case CompassOverlaySettings.CompassLocation.BottomCenter
-                lp_center = New PointF(lr_rec.X + lr_rec.Width / 2 + Settings.Scale * 12, lr_rec.Bottom - 4 - Settings.Scale * 12)
+                lp_center = New PointF(lr_rec.X + lr_rec.Width / 2, lr_rec.Bottom - 4 - Settings.Scale * 12)
             Case CompassOverlaySettings.CompassLocation.BottomRight
                 lp_center = New PointF(lr_rec.X + lr_rec.Width - 4 - Settings.Scale * 12, lr_rec.Bottom - 4 - Settings.Scale * 12)
             Case CompassOverlaySettings.CompassLocation.TopLeft
                 lp_center = New PointF(lr_rec.X + 4 + Settings.Scale * 12, lr_rec.Top + 4 + Settings.Scale * 12)
             Case CompassOverlaySettings.CompassLocation.TopCenter
-                lp_center = New PointF(lr_rec.X + lr_rec.Width / 2 + Settings.Scale * 12, lr_rec.Top + 4 + Settings.Scale * 12)
+                lp_center = New PointF(lr_rec.X + lr_rec.Width / 2, lr_rec.Top + 4 + Settings.Scale * 12)
             Case CompassOverlaySettings.CompassLocation.TopRight
                 lp_center = New PointF(lr_rec.X + lr_rec.Width - 4 - Settings.Scale * 12, lr_rec.Top + 4 + Settings.Scale * 12)
             Case CompassOverlaySettings.CompassLocation.LeftCenter

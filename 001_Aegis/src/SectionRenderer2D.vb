@@ -141,7 +141,7 @@ Public Class SectionRenderer2D
             If _meshes IsNot value Then
                 _meshes = value
                 If _meshSliceRenderer IsNot Nothing Then
-                    _meshSliceRenderer.GetMeshSlice(_plane, New List(Of Mesh)(_meshes))
+                    _meshSliceRenderer.GetMeshSlice(_plane, If(_meshes IsNot Nothing, New List(Of Mesh)(_meshes), New List(Of Mesh)()))
                 End If
             End If
         End Set
@@ -379,7 +379,7 @@ Public Class SectionRenderer2D
         If MyBase._matrix IsNot Nothing Then
             ' The clip is saved so the intersection with _bounds can be undone before the base
             ' class draws.
-            Dim clip As Region = g.Clip.Clone()
+            Dim clip As Region = g.Clip
             g.SmoothingMode = SmoothingMode.AntiAlias
             g.IntersectClip(MyBase._bounds)
 
@@ -404,6 +404,7 @@ Public Class SectionRenderer2D
 
             ' The clip is restored first, so MyBase.Draw is not limited to _bounds.
             g.Clip = clip
+            clip.Dispose()
             MyBase.Draw(g, focused)
         End If
     End Sub
@@ -474,13 +475,13 @@ Public Class SectionRenderer2D
                 ' edges. Any other value falls back to bottom-left.
                 centre = New PointF(_bounds.X + 4 + CompassScale * 12, _bounds.Bottom - 4 - CompassScale * 12)
             Case CompassLocationChoices.BottomCenter
-                centre = New PointF(_bounds.X + _bounds.Width / 2 + CompassScale * 12, _bounds.Bottom - 4 - CompassScale * 12)
+                centre = New PointF(_bounds.X + _bounds.Width / 2, _bounds.Bottom - 4 - CompassScale * 12)
             Case CompassLocationChoices.BottomRight
                 centre = New PointF(_bounds.X + _bounds.Width - 4 - CompassScale * 12, _bounds.Bottom - 4 - CompassScale * 12)
             Case CompassLocationChoices.TopLeft
                 centre = New PointF(_bounds.X + 4 + CompassScale * 12, _bounds.Top + 4 + CompassScale * 12)
             Case CompassLocationChoices.TopCenter
-                centre = New PointF(_bounds.X + _bounds.Width / 2 + CompassScale * 12, _bounds.Top + 4 + CompassScale * 12)
+                centre = New PointF(_bounds.X + _bounds.Width / 2, _bounds.Top + 4 + CompassScale * 12)
             Case CompassLocationChoices.TopRight
                 centre = New PointF(_bounds.X + _bounds.Width - 4 - CompassScale * 12, _bounds.Top + 4 + CompassScale * 12)
             Case CompassLocationChoices.LeftCenter
@@ -648,6 +649,7 @@ Public Class SectionRenderer2D
     Private Sub DrawLabel(lineSeg As LineSegmentF, label As String, g As Graphics, settings As AxisDisplaySettings)
         Dim labelSize As SizeF = g.MeasureString(label, Font)
         Dim textStyle As TextStyle = settings.LabelTextStyle
+        Dim labelBrush As New SolidBrush(textStyle.TextColor)
         Dim topEdge As LineSegmentF = New LineSegmentF(New PointF(_bounds.Left, _bounds.Top), New PointF(_bounds.Right, _bounds.Top))
         Dim leftEdge As LineSegmentF = New LineSegmentF(New PointF(_bounds.Left, _bounds.Top), New PointF(_bounds.Left, _bounds.Bottom))
         Dim bottomEdge As LineSegmentF = New LineSegmentF(New PointF(_bounds.Left, _bounds.Bottom), New PointF(_bounds.Right, _bounds.Bottom))
@@ -672,14 +674,15 @@ Public Class SectionRenderer2D
                 ' Both top and bottom labels run from the lower point to the upper one, so they
                 ' read upward. The offsets are negated at the bottom so the text stays on the same
                 ' side of the line.
-                Aegis.GDIHelper.DrawTextAlongLine(g, New PointF() {New PointF(intersection.X + offset.X, intersection.Y + offset.Y), intersection}, label, textStyle.TextFont, -settings.TextOffsetFromLine, settings.TextAlignment, New SolidBrush(textStyle.TextColor), settings.TextOffsetAlongLine)
+                Aegis.GDIHelper.DrawTextAlongLine(g, New PointF() {New PointF(intersection.X + offset.X, intersection.Y + offset.Y), intersection}, label, textStyle.TextFont, -settings.TextOffsetFromLine, settings.TextAlignment, labelBrush, settings.TextOffsetAlongLine)
             End If
 
             intersection = Intersections.GetLineSegFLineSegFContinousIntersection(lineSeg, bottomEdge)
             If Not Single.IsNaN(intersection.X) Then
-                Aegis.GDIHelper.DrawTextAlongLine(g, New PointF() {intersection, New PointF(intersection.X - offset.X, intersection.Y - offset.Y)}, label, textStyle.TextFont, settings.TextOffsetFromLine, settings.TextAlignment, New SolidBrush(textStyle.TextColor), -settings.TextOffsetAlongLine)
+                Aegis.GDIHelper.DrawTextAlongLine(g, New PointF() {intersection, New PointF(intersection.X - offset.X, intersection.Y - offset.Y)}, label, textStyle.TextFont, settings.TextOffsetFromLine, settings.TextAlignment, labelBrush, -settings.TextOffsetAlongLine)
             End If
 
+            labelBrush.Dispose()
             Return
         End If
 
@@ -692,13 +695,14 @@ Public Class SectionRenderer2D
 
         Dim crossing As PointF = Intersections.GetLineSegFLineSegFContinousIntersection(lineSeg, leftEdge)
         If Not Single.IsNaN(crossing.X) Then
-            Aegis.GDIHelper.DrawTextAlongLine(g, New PointF() {crossing, New PointF(crossing.X - offset.X, crossing.Y - offset.Y)}, label, textStyle.TextFont, -settings.TextOffsetFromLine, settings.TextAlignment, New SolidBrush(textStyle.TextColor), -settings.TextOffsetAlongLine)
+            Aegis.GDIHelper.DrawTextAlongLine(g, New PointF() {crossing, New PointF(crossing.X - offset.X, crossing.Y - offset.Y)}, label, textStyle.TextFont, -settings.TextOffsetFromLine, settings.TextAlignment, labelBrush, -settings.TextOffsetAlongLine)
         End If
 
         crossing = Intersections.GetLineSegFLineSegFContinousIntersection(lineSeg, rightEdge)
         If Not Single.IsNaN(crossing.X) Then
-            Aegis.GDIHelper.DrawTextAlongLine(g, New PointF() {New PointF(crossing.X + offset.X, crossing.Y + offset.Y), crossing}, label, textStyle.TextFont, settings.TextOffsetFromLine, settings.TextAlignment, New SolidBrush(textStyle.TextColor), settings.TextOffsetAlongLine)
+            Aegis.GDIHelper.DrawTextAlongLine(g, New PointF() {New PointF(crossing.X + offset.X, crossing.Y + offset.Y), crossing}, label, textStyle.TextFont, settings.TextOffsetFromLine, settings.TextAlignment, labelBrush, settings.TextOffsetAlongLine)
         End If
+        labelBrush.Dispose()
     End Sub
 
     Public Enum GridOverlyType
