@@ -256,6 +256,14 @@ Partial Public Class SelectableRingObjectsTree
         _interactionObject.ActiveRingEntity = rnode.Ring
     End Sub
 
+    Private Function FindParentRingNode(node As DevComponents.AdvTree.Node) As RingNodeEx
+        Dim p As DevComponents.AdvTree.Node = node.Parent
+        While Not p Is Nothing AndAlso Not TypeOf p Is RingNodeEx
+            p = p.Parent
+        End While
+        Return CType(p, RingNodeEx)
+    End Function
+
     Private Sub HandleSelected(node As DevComponents.AdvTree.Node)
         Dim rnode As RingNodeEx
         Dim rnode1 As RingNodeEx
@@ -278,22 +286,21 @@ Partial Public Class SelectableRingObjectsTree
             ElseIf TypeOf (node) Is RingNodeEx Then
                 HandleRingNodeSelected(CType(node, RingNodeEx))
             ElseIf TypeOf (node) Is HoleNode Then
-                ' A hole node is expected directly under a ring node. A charge node sits one level
-                ' further down, under its hole, and a priming point two levels down, under its
-                ' charge. These casts fail for any other nesting.
-                rnode = CType(node.Parent, RingNodeEx)
+                ' A hole node sits under a ring node, or under a slot node of that ring. Charge
+                ' and priming point nodes sit further down, so the nearest ring node above is used.
+                rnode = FindParentRingNode(node)
                 HandleRingNodeSelected(rnode)
 
                 ' The hole goes through the indexer called with True, which is the same indexer
                 ' OnActiveHoleChanged reads the selected hole from.
                 _interactionObject.ActiveHole(True) = CType(node, HoleNode).Hole
             ElseIf TypeOf (node) Is ChargeNode Then
-                rnode1 = CType(node.Parent.Parent, RingNodeEx)
+                rnode1 = FindParentRingNode(node)
                 HandleRingNodeSelected(rnode1)
 
                 _interactionObject.ActiveRingEntity.SelectedCharge = CType(node, ChargeNode).Charge
             ElseIf TypeOf (node) Is PrimePointNode Then
-                Dim rnode2 As RingNodeEx = CType(node.Parent.Parent.Parent, RingNodeEx)
+                Dim rnode2 As RingNodeEx = FindParentRingNode(node)
 
                 HandleRingNodeSelected(rnode2)
                 _interactionObject.ActiveRingEntity.SelectedPrimer = CType(node, PrimePointNode).PrimingPoint
@@ -498,8 +505,8 @@ Partial Public Class SelectableRingObjectsTree
             ' tree. A second node for the same ring throws ArgumentException.
             dict.Add(cr, New SelectableRingObjectsTree.CheckedItems(cr))
         ElseIf TypeOf node Is HoleNode Then
-            ' The ring node is looked up by the same parent depths that HandleSelected uses.
-            Dim cr = CType(node.Parent, RingNode).Ring
+            ' The ring node is looked up the same way HandleSelected finds it.
+            Dim cr = FindParentRingNode(node).Ring
 
             If Not dict.Keys.Contains(cr) Then
                 dict.Add(cr, New SelectableRingObjectsTree.CheckedItems(cr))
@@ -515,7 +522,7 @@ Partial Public Class SelectableRingObjectsTree
 
             dict(cr).CheckedSlots.Add(CType(node, SelectableRingObjectsTree.SlotNode).Slot)
         ElseIf TypeOf node Is ChargeNode Then
-            Dim cr = CType(node.Parent.Parent, RingNode).Ring
+            Dim cr = FindParentRingNode(node).Ring
 
             If Not (dict.Keys.Contains(cr)) Then
                 dict.Add(cr, New SelectableRingObjectsTree.CheckedItems(cr))
@@ -523,7 +530,7 @@ Partial Public Class SelectableRingObjectsTree
 
             dict(cr).CheckedCharges.Add(CType(node, SelectableRingObjectsTree.ChargeNode).Charge)
         ElseIf TypeOf node Is PrimePointNode Then
-            Dim cr = CType(node.Parent.Parent.Parent, RingNode).Ring
+            Dim cr = FindParentRingNode(node).Ring
 
             If Not (dict.Keys.Contains(cr)) Then
                 dict.Add(cr, New SelectableRingObjectsTree.CheckedItems(cr))
