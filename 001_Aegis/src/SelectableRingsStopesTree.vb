@@ -741,7 +741,7 @@ Public Class SelectableRingsStopesTree
             next_node = Me.last_selected_project_node.NextNode
 
             If next_node Is Nothing Then
-                next_node = Me.last_selected_project_node.Parent.Nodes(0)
+                next_node = If(Me.last_selected_project_node.Parent Is Nothing, Me.Nodes(0), Me.last_selected_project_node.Parent.Nodes(0))
             End If
 
             Me.SelectedNode = next_node
@@ -756,7 +756,8 @@ Public Class SelectableRingsStopesTree
             previous_node = Me.last_selected_project_node.PrevNode
 
             If previous_node Is Nothing Then
-                previous_node = Me.last_selected_project_node.Parent.Nodes(Me.last_selected_project_node.Parent.Nodes.Count - 1)
+                Dim siblings As NodeCollection = If(Me.last_selected_project_node.Parent Is Nothing, Me.Nodes, Me.last_selected_project_node.Parent.Nodes)
+                previous_node = siblings(siblings.Count - 1)
             End If
 
             Me.SelectedNode = previous_node
