@@ -229,17 +229,17 @@ Public Class SelectedExplosiveView
     End Sub
 
     ''' <summary>
-    ''' Expects Controller.Explosive to be set, since its ChargeDiameters is read directly.
+    ''' Passes an empty list to the grid when Controller.Explosive is not set.
     ''' </summary>
     Private Sub UpdateUnitSelectorGrid()
-        Me.grid_diameters.UpdateGrid(Controller.Explosive.ChargeDiameters)
+        Me.grid_diameters.UpdateGrid(If(Controller.Explosive Is Nothing, New List(Of UUBase.Common.Core.ExplosiveChargeDiameter), Controller.Explosive.ChargeDiameters))
     End Sub
 
     ''' <summary>
-    ''' Expects Controller.Explosive to be set, since its VODParameters is read directly.
+    ''' Passes Nothing to the grid when Controller.Explosive is not set.
     ''' </summary>
     Private Sub UpdateParametersGrid()
-        Me.grid_parameters.VODParameters = Controller.Explosive.VODParameters
+        Me.grid_parameters.VODParameters = If(Controller.Explosive Is Nothing, Nothing, Controller.Explosive.VODParameters)
     End Sub
 #End Region 'Initialization
 
@@ -295,7 +295,7 @@ Public Class SelectedExplosiveView
             ' Without a VOD curve, the plain box always shows the localized "nothing" text. The
             ' error-capable box is blank and normal when no explosive is chosen. When a real
             ' explosive simply lacks a curve, it shows the "nothing" text in the error state.
-            If Not Controller.Explosive.VODParameters Is Nothing Then
+            If Controller.Explosive IsNot Nothing AndAlso Controller.Explosive.VODParameters IsNot Nothing Then
                 Me.txt_vod_parameters.Text = Controller.Explosive.VODParameters.Name
 
                 Me.txt_vod_paramerters1.BaseText = Controller.Explosive.VODParameters.Name
@@ -524,7 +524,7 @@ Public Class SelectedExplosiveView
 
             ' Header row for the export.
             output.AppendLine(String.Join(delimiter, {My.Resources.UI_Strings.str_Name1, My.Resources.UI_Strings.str_Value, My.Resources.UI_Strings.str_Unit}))
-            format_str = "{1}" & delimiter & "{0}"
+            format_str = "{0}" & delimiter & "{1}"
             output.AppendFormat(format_str, My.Resources.UI_Strings.str_Name1, SelectedExplosive.Name, "").AppendLine()
 
             output.AppendFormat(format_str, My.Resources.UI_Strings.str_Manufacturer, SelectedExplosive.ManufacturerName, "").AppendLine()
