@@ -138,7 +138,8 @@ Public Class AttenuationCalculatorDP
     Public Shared Function GetAcceptableTypeNames() As String()
 
         Return New String() {
-            "Aegis.Serialization.AttenuationCalculatorRowDP"
+            "Aegis.Serialization.AttenuationCalculatorRowDP",
+            GetType(AttenuationCalculatorDP).FullName
             }
 
     End Function
