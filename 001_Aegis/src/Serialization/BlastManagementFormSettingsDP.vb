@@ -41,7 +41,7 @@ Partial Public Class BlastManagementRingViewSettingsDP
     Return item
   End Function
   Public Shared Function GetAcceptableTypeNames() As String()
-    Return New String() {GetType(BlastManagementFormSettings).ToString()}
+    Return New String() {GetType(BlastManagementRingViewSettings).ToString()}
   End Function
 End Class
 Partial Public Class BlastManagementPlanViewSettingsDP
@@ -104,7 +104,7 @@ Partial Public Class BlastManagementPlanViewSettingsDP
     Return item
   End Function
   Public Shared Function GetAcceptableTypeNames() As String()
-    Return New String() {GetType(BlastManagementFormSettings).ToString()}
+    Return New String() {GetType(BlastManagementPlanViewSettings).ToString()}
   End Function
 End Class
 Partial Public Class BlastManagementFormSettingsDP
