@@ -36,7 +36,7 @@ Namespace Serialization
 		End Function
 
 		Public Shared Function GetAcceptableTypeNames() As String()
-			Return { "CompassOverlaySettings" }
+			Return { "CompassOverlaySettings", GetType(CompassOverlaySettingsDP).FullName }
 		End Function
 	End Class
 End Namespace
