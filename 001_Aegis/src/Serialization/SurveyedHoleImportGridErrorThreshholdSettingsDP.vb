@@ -33,7 +33,7 @@ Public Class SurveyedHoleImportGridErrorThreshholdSettingsDP
     End Function
 
     Public Shared Function GetAcceptableTypeNames() As String()
-        Return {GetType(SurveyedHoleImportGridErrorThreshholdSettings).ToString}
+        Return {GetType(SurveyedHoleImportGridErrorThreshholdSettingsDP).ToString}
     End Function
 End Class
 End Namespace
