@@ -41,7 +41,7 @@ Public Class SurveyedHolesManualImportGridSettingsDP
     End Function
 
     Public Shared Function GetAcceptableTypeNames() As String()
-        Return New String() {"Aegis.Serialization.SurveyedHolesManualImportGridSettingsDP "}
+        Return New String() {"Aegis.Serialization.SurveyedHolesManualImportGridSettingsDP"}
     End Function
 
 End Class
