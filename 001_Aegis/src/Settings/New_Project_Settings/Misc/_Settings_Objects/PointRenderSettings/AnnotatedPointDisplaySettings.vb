@@ -44,7 +44,7 @@ Namespace Settings.New_Project_Settings.Misc._Settings_Objects.PointRenderSettin
             End Set
         End Property
 
-        Private _ConditionalStyles As List(Of PointConditionalStyle)
+        Private _ConditionalStyles As New List(Of PointConditionalStyle)
         Public Const PiConditionalStyles As String = "ConditionalStyles"
         Public Property ConditionalStyles As List(Of PointConditionalStyle)
             Get
