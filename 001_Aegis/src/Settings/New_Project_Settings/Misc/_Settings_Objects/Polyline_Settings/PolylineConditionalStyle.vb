@@ -95,14 +95,18 @@ Public Class PolylineConditionalStyle
 
     ''' <summary>
     ''' Copies values into this existing object; items of any other type are ignored. Style is
-    ''' loaded in place rather than reassigned, so this object keeps its own Style instance.
+    ''' loaded in place when already set, otherwise set to a copy, so this object keeps its own Style instance.
     ''' </summary>
     Public Sub Load(item As IBindableObject) Implements IBindableObject.Load
         Dim p As PolylineConditionalStyle = TryCast(item, PolylineConditionalStyle)
         If p IsNot Nothing Then
             Criteria = p.Criteria
             Visible = p.Visible
-            Style.Load(p.Style)
+            If Style Is Nothing Then
+                Style = p.Style?.Clone()
+            Else
+                Style.Load(p.Style)
+            End If
         End If
     End Sub
 
