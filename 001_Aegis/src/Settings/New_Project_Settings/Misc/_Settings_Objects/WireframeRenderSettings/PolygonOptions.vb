@@ -65,7 +65,7 @@ Public Class PolygonOptions
         Set(ByVal value As DisplayMode)
             If Object.Equals(_PolygonDisplayMode, value) Then Return
             _PolygonDisplayMode = value
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(PiOverriddenPolygonStyle))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(PiPolygonDisplayMode))
         End Set
     End Property
 
