@@ -111,7 +111,7 @@ Public Class PolylineOptions
         If other Is Me Then Return True
 
         If other.PolylineDisplayMode <> PolylineDisplayMode Then Return False
-        If Not other.OverriddenPolylineStyle.Equals(OverriddenPolylineStyle) Then Return False
+        If Not Object.Equals(other.OverriddenPolylineStyle, OverriddenPolylineStyle) Then Return False
 
         Return True
     End Function
