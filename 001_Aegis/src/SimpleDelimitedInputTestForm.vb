@@ -56,8 +56,8 @@ Public Class SimpleDelimitedInputTestForm
         Dim _converter2 As New UUBase.Common.Math.Units.DensityConverter(Density.unit.gcm, Density.unit.lbscf)
         DelimitedDoubleUnitInput3.Initialize(_converter2, Density.unit.gcm, Density.unit.lbscf, is_metric, m_number_of_decimals, DelimitedDoubleUnitInput.SortValues.Ascending, btn_show_trailing_zeros.Checked)
 
-        Dim _converter3 As New UUBase.Common.Math.Units.EnergyConverter(Energy.unit.btu, Energy.unit.J)
-        DelimitedDoubleUnitInput4.Initialize(_converter3, Energy.unit.btu, Energy.unit.J, is_metric, m_number_of_decimals, DelimitedDoubleUnitInput.SortValues.Descending, btn_show_trailing_zeros.Checked)
+        Dim _converter3 As New UUBase.Common.Math.Units.EnergyConverter(Energy.unit.J, Energy.unit.btu)
+        DelimitedDoubleUnitInput4.Initialize(_converter3, Energy.unit.J, Energy.unit.btu, is_metric, m_number_of_decimals, DelimitedDoubleUnitInput.SortValues.Descending, btn_show_trailing_zeros.Checked)
 
     End Sub
 
