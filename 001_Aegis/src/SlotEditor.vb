@@ -416,16 +416,23 @@ Partial Public Class SlotEditor
                 Return
             End If
 
+            If _slot IsNot Nothing Then
+                RemoveHandler _slot.Changed, AddressOf Me._slotChanged
+            End If
             _slot = value
             If _slot IsNot Nothing Then
                 ' Any change to the slot triggers an immediate repaint.
-                AddHandler _slot.Changed, Sub(sender As Object, e As EventArgs) Me.Refresh()
+                AddHandler _slot.Changed, AddressOf Me._slotChanged
             End If
             Me._initRenderer()
 
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(SLOT_PROPERTY_IDENTIFIER))
         End Set
     End Property
+
+    Private Sub _slotChanged(sender As Object, e As EventArgs)
+        Me.Refresh()
+    End Sub
 #End Region
 #Region "Units"
     Public Const DISPLAY_BASE_UNITS_PROPERTY_IDENTIFIER As String = "DisplayBaseUnits"
@@ -1020,6 +1027,8 @@ Partial Public Class SlotEditor
         Me.Slot.Holes.RemoveAll(Function(h As SlotPatternHole) Me._slotRenderer.SelectedHoles.Contains(h))
 
         Me._slotRenderer.SelectedHoles.Clear()
+        Me.OnSelectionChanged()
+        Me.OnChangesMade()
         Me.Invalidate()
     End Sub
 
@@ -1043,6 +1052,12 @@ Partial Public Class SlotEditor
 #Region "Key Handling"
     Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, keyData As System.Windows.Forms.Keys) As Boolean
         If Me._viewport Is Nothing Then
+            Return MyBase.ProcessCmdKey(msg, keyData)
+        End If
+
+        ' With holes selected, arrow keys go on to OnKeyDown, which nudges the holes.
+        If (keyData = Keys.Up OrElse keyData = Keys.Down OrElse keyData = Keys.Left OrElse keyData = Keys.Right) AndAlso
+           Me._slotRenderer IsNot Nothing AndAlso Me._slotRenderer.SelectedHoles.Count > 0 Then
             Return MyBase.ProcessCmdKey(msg, keyData)
         End If
 
@@ -1093,7 +1108,7 @@ Partial Public Class SlotEditor
         Dim delta As Integer = e.Delta
 
         If Me._viewport IsNot Nothing Then
-            If Me._slotRenderer IsNot Nothing AndAlso Me.Bounds.Contains(e.Location) Then
+            If Me._slotRenderer IsNot Nothing AndAlso Me.ClientRectangle.Contains(e.Location) Then
                 ' Each wheel unit scales the view by 0.2%. A usual notch of 120 gives 1.002^120,
                 ' about 1.27 (zoom in), and -120 gives about 0.79 (zoom out). Only the upper scale
                 ' limit is enforced.
@@ -1136,10 +1151,11 @@ Partial Public Class SlotEditor
 
     Protected Function LengthString(value As Double) As String
         If Me.DisplayBaseUnits Then
-            Return String.Format("{0}{1}", value.ToString("G4"), "in")
-        Else
-            Dim result As Double = Length.Convert(value, Length.Unit.Meter, Length.Unit.Foot)
+            Dim result As Double = Length.Convert(value, Length.Unit.Meter, Length.Unit.Millimeter)
             Return String.Format("{0}{1}", result.ToString("F2"), "mm")
+        Else
+            Dim result As Double = Length.Convert(value, Length.Unit.Meter, Length.Unit.Inch)
+            Return String.Format("{0}{1}", result.ToString("G4"), "in")
         End If
     End Function
 
@@ -1201,6 +1217,9 @@ Partial Public Class SlotEditor
         Me._ttHoverTimer.Stop()
         Me._isMouseInClient = True
         Me._mouseLocMeasuring = e.Location
+        If Me._slotRenderer Is Nothing Then
+            Return
+        End If
 
         If Not Me._hasMouseMoved AndAlso (Me._mouseState = EMouseState.Panning Or Me._mouseState = EMouseState.MovingHoles) Then
             ' Dragging only starts after the cursor moves more than 4 pixels from the mouse-down
@@ -1672,6 +1691,9 @@ Partial Public Class SlotEditor
             Exit Sub
         End If
 
+        If Me._ttHoverWindow IsNot Nothing Then
+            Me._ttHoverWindow.Dispose()
+        End If
         Me._ttHoverWindow = New ToolTip()
         Me._ttHoverWindow.ShowAlways = True
         Me._ttHoverWindow.UseFading = True
@@ -1708,7 +1730,7 @@ Partial Public Class SlotEditor
         ' Each moved point is then snapped again.
         Dim delta As Single = 0.01F
 
-        If Me._slotRenderer.SelectedHoles.Count > 0 AndAlso
+        If Me._slotRenderer IsNot Nothing AndAlso Me._slotRenderer.SelectedHoles.Count > 0 AndAlso
            (e.KeyCode = Keys.Up OrElse e.KeyCode = Keys.Down OrElse e.KeyCode = Keys.Left OrElse e.KeyCode = Keys.Right) Then
 
             If Me.GridSnap IsNot Nothing Then
