@@ -45,6 +45,7 @@ Public Class SlotPatternEditor3
     Dim _makeChangesDialogResult As Boolean = False
 
     Private _props As CustomSlotProperties
+    Private _customHolePopupCloseHandler As EventHandler
 
     ''' <summary>
     ''' Seed lists written into StringMap only when no saved list exists yet.
@@ -757,7 +758,7 @@ Public Class SlotPatternEditor3
                 New Tuple(Of String, Double)(My.Resources.UnitsOfMeasure.str_inches_in, 60.0)}
 
             For Each item As Tuple(Of String, Double) In snapList
-                Dim bI As New DevComponents.DotNetBar.ButtonItem(item.Item1, item.Item1)
+                Dim bI As New DevComponents.DotNetBar.ButtonItem(item.Item2.ToString, String.Format("{0} {1}", item.Item2.ToString, item.Item1))
                 AddHandler bI.Click, AddressOf UserPickedNewSnap
                 ' Imperial tags are stored in millimetres, so 0.25 in becomes a tag of 6.35.
                 ' Metric tags above are stored as listed.
@@ -826,8 +827,8 @@ Public Class SlotPatternEditor3
 
     ''' <summary>
     ''' Rebuilds the add-hole menu from a sorted copy, so the menu is ascending while the
-    ''' common-radii list keeps its most-recent-first order. Each call attaches one more PopupClose
-    ''' handler to btn_insert_hole.
+    ''' common-radii list keeps its most-recent-first order. Each call replaces the PopupClose
+    ''' handler on btn_insert_hole.
     ''' </summary>
     Private Sub AddItemsToAddHoleButton()
         btn_insert_hole.SubItems.Clear()
@@ -854,7 +855,9 @@ Public Class SlotPatternEditor3
                                                        btn_insert_hole.ClosePopup()
                                                    End If
                                                End Sub
-        AddHandler btn_insert_hole.PopupClose, Sub(sender As Object, e As EventArgs) AddCustomHole(tbItemCustomRadius)
+        If _customHolePopupCloseHandler IsNot Nothing Then RemoveHandler btn_insert_hole.PopupClose, _customHolePopupCloseHandler
+        _customHolePopupCloseHandler = Sub(sender As Object, e As EventArgs) AddCustomHole(tbItemCustomRadius)
+        AddHandler btn_insert_hole.PopupClose, _customHolePopupCloseHandler
 
         btn_insert_hole.SubItems.Add(tbItemCustomRadius)
 
