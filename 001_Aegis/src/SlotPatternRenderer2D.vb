@@ -621,9 +621,10 @@ Partial Public Class SlotPatternRenderer2D
     ''' The caller's array is rotated in place.
     ''' </summary>
     Private Sub RotatePointArray(ByRef input() As PointF, angle As Single)
-        Dim rotationMatrix As Matrix = New Matrix()
-        rotationMatrix.Rotate(angle)
-        rotationMatrix.TransformPoints(input)
+        Using rotationMatrix As Matrix = New Matrix()
+            rotationMatrix.Rotate(angle)
+            rotationMatrix.TransformPoints(input)
+        End Using
     End Sub
 
     ''' <summary>
@@ -663,9 +664,11 @@ Partial Public Class SlotPatternRenderer2D
                             Dim textOffset As VectorF = (g.MeasureString(My.Resources.UI_Strings.str_Reference_Line, DisplaySettings.XAxisDisplaySettings.LabelTextStyle.TextFont).Width + 15) * lineDirection
 
                             If ShowAxisLabels Then
-                                GDIHelper.DrawTextAlongLine(g, {Line.Line.P1, New PointF(Line.Line.P1.X + textOffset.X, Line.Line.P1.Y + textOffset.Y)},
-                                                            My.Resources.UI_Strings.str_Reference_Line, DisplaySettings.XAxisDisplaySettings.LabelTextStyle.TextFont, 0.0F, GDIHelper.TextAlignmentOptions.Aligned,
-                                                            New SolidBrush(axisXPen.Color), 0.0F)
+                                Using labelBrush As New SolidBrush(axisXPen.Color)
+                                    GDIHelper.DrawTextAlongLine(g, {Line.Line.P1, New PointF(Line.Line.P1.X + textOffset.X, Line.Line.P1.Y + textOffset.Y)},
+                                                                My.Resources.UI_Strings.str_Reference_Line, DisplaySettings.XAxisDisplaySettings.LabelTextStyle.TextFont, 0.0F, GDIHelper.TextAlignmentOptions.Aligned,
+                                                                labelBrush, 0.0F)
+                                End Using
                             End If
 
                             g.DrawSafeLine(axisXPen, Line.Line.P1.X, Line.Line.P1.Y, Line.Line.P2.X, Line.Line.P2.Y)
@@ -699,9 +702,11 @@ Partial Public Class SlotPatternRenderer2D
                             Dim textOffset As VectorF = (g.MeasureString(My.Resources.UI_Strings.str_Ring, DisplaySettings.YAxisDisplaySettings.LabelTextStyle.TextFont).Width + 50) * lineDirection
 
                             If ShowAxisLabels Then
-                                GDIHelper.DrawTextAlongLine(g, {Line.Line.P1, New PointF(Line.Line.P1.X + textOffset.X, Line.Line.P1.Y + textOffset.Y)},
-                                                            My.Resources.UI_Strings.str_Ring, DisplaySettings.YAxisDisplaySettings.LabelTextStyle.TextFont, 0.0F, GDIHelper.TextAlignmentOptions.Aligned,
-                                                            New SolidBrush(axisYPen.Color), 0.0F)
+                                Using labelBrush As New SolidBrush(axisYPen.Color)
+                                    GDIHelper.DrawTextAlongLine(g, {Line.Line.P1, New PointF(Line.Line.P1.X + textOffset.X, Line.Line.P1.Y + textOffset.Y)},
+                                                                My.Resources.UI_Strings.str_Ring, DisplaySettings.YAxisDisplaySettings.LabelTextStyle.TextFont, 0.0F, GDIHelper.TextAlignmentOptions.Aligned,
+                                                                labelBrush, 0.0F)
+                                End Using
                             End If
 
                             g.DrawSafeLine(axisYPen, Line.Line.P1.X, Line.Line.P1.Y, Line.Line.P2.X, Line.Line.P2.Y)
@@ -1008,6 +1013,7 @@ Partial Public Class SlotPatternRenderer2D
     ''' </summary>
     Private Sub DrawGrid(g As Graphics)
         Dim ListOfMinorGridLines As List(Of LineGrid), ListOfMajorGridLines As List(Of LineGrid), CadEndPoints As RectangleF
+        Dim grid_clip As Region = g.Clip
 
         ListOfMajorGridLines = New List(Of LineGrid)
         ListOfMinorGridLines = New List(Of LineGrid)
@@ -1018,7 +1024,8 @@ Partial Public Class SlotPatternRenderer2D
         Me.CoefficientsCalculationForGrid(ListOfMajorGridLines, ListOfMinorGridLines, CadEndPoints, Me.GridSettings)
         Me.DrawMajorAndMinorGridLines(g, ListOfMajorGridLines, ListOfMinorGridLines, Me.GridSettings)
         Me.DrawMajorAndMinorGridLabels(g, ListOfMajorGridLines, ListOfMinorGridLines, CadEndPoints, Me.GridSettings)
-        g.ResetClip()
+        g.Clip = grid_clip
+        grid_clip.Dispose()
     End Sub
 
     ''' <summary>
@@ -1037,22 +1044,22 @@ Partial Public Class SlotPatternRenderer2D
                 origin = New PointF(Me._bounds.X + 4 + Me.CompassScale * 12, Me._bounds.Top + 4 + Me.CompassScale * 12)
 
             Case SectionRenderer2D.CompassLocationChoices.TopCenter
-                origin = New PointF(Me._bounds.X + Me._bounds.Width / 2 + Me.CompassScale * 12, Me._bounds.Top + 4 + Me.CompassScale * 12)
+                origin = New PointF(Me._bounds.X + Me._bounds.Width / 2, Me._bounds.Top + 4 + Me.CompassScale * 12)
 
             Case SectionRenderer2D.CompassLocationChoices.TopRight
                 origin = New PointF(Me._bounds.X + Me._bounds.Width - 4 - Me.CompassScale * 12, Me._bounds.Top + 4 + Me.CompassScale * 12)
 
             Case SectionRenderer2D.CompassLocationChoices.LeftCenter
-                origin = New PointF(Me._bounds.X + 4 + Me.CompassScale * 12, Me._bounds.Height / 2 - 4 - Me.CompassScale * 12)
+                origin = New PointF(Me._bounds.X + 4 + Me.CompassScale * 12, Me._bounds.Top + Me._bounds.Height / 2 - 4 - Me.CompassScale * 12)
 
             Case SectionRenderer2D.CompassLocationChoices.RightCenter
-                origin = New PointF(Me._bounds.X + Me._bounds.Width - 4 - Me.CompassScale * 12, Me._bounds.Height / 2 - 4 - Me.CompassScale * 12)
+                origin = New PointF(Me._bounds.X + Me._bounds.Width - 4 - Me.CompassScale * 12, Me._bounds.Top + Me._bounds.Height / 2 - 4 - Me.CompassScale * 12)
 
             Case SectionRenderer2D.CompassLocationChoices.BottomLeft
                 origin = New PointF(Me._bounds.X + 4 + Me.CompassScale * 12, Me._bounds.Bottom - 4 - Me.CompassScale * 12)
 
             Case SectionRenderer2D.CompassLocationChoices.BottomCenter
-                origin = New PointF(Me._bounds.X + Me._bounds.Width / 2 + Me.CompassScale * 12, Me._bounds.Bottom - 4 - Me.CompassScale * 12)
+                origin = New PointF(Me._bounds.X + Me._bounds.Width / 2, Me._bounds.Bottom - 4 - Me.CompassScale * 12)
 
             Case Else
                 origin = New PointF(Me._bounds.X + 4 + Me.CompassScale * 12, Me._bounds.Bottom - 4 - Me.CompassScale * 12)
