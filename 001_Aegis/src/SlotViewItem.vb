@@ -125,15 +125,15 @@ Partial Public Class SlotViewItem
             _slotPatternRenderer.ShowScaleRatio = _showScaleRatio
             _slotPatternRenderer.ShowHoleLabels = _ShowHoleLabels
             _slotPatternRenderer.HoleLabelColor = _HoleLabelColor
-            ' These fonts are not scaled. ScaleFont returns early when the factor has not changed,
-            ' so a rebuilt renderer keeps these sizes until a different factor is applied.
-            _slotPatternRenderer.HoleLabelFont = HoleLabelFont
+            ' These fonts are scaled by the last factor given to ScaleFont, once one has been
+            ' applied, because ScaleFont returns early when the factor has not changed.
+            _slotPatternRenderer.HoleLabelFont = If(_fontScale > 0 AndAlso HoleLabelFont IsNot Nothing, ScaledHoleLabelFont(), HoleLabelFont)
             _slotPatternRenderer.ShowSlotBoundry = _ShowSlotBoundary
-            _slotPatternRenderer.DelayLabelFont = DelayLabelFont
+            _slotPatternRenderer.DelayLabelFont = If(_fontScale > 0 AndAlso DelayLabelFont IsNot Nothing, ScaledDelayLabelFont(), DelayLabelFont)
             _slotPatternRenderer.DelayLabelColor = _DelayLabelColor
             _slotPatternRenderer.ShowDelayLabels = _ShowDelays
             _slotPatternRenderer.Azimuth = _azimuth
-            _slotPatternRenderer.Font = Font
+            _slotPatternRenderer.Font = If(_fontScale > 0 AndAlso Font IsNot Nothing, ScaledFont(), Font)
 
 
             _slotPatternRenderer.GridSettings = Me.GridSettings
@@ -147,7 +147,7 @@ Partial Public Class SlotViewItem
                 _DelayValues = New Dictionary(Of String, String)()
 
                 Dim delimiter As Char = ","c
-                If CultureHelper.GetNumberDecimalSeparator() = ";" Then
+                If CultureHelper.GetNumberDecimalSeparator() = "," Then
                     delimiter = ";"c
                 End If
 
@@ -696,22 +696,24 @@ Partial Public Class SlotViewItem
                 Dim associatedRing As RingEntity = _ringSet.FindRingWithSlotIndex(_slotIndex.Value)
                 If associatedRing Is Nothing Then
                     g.DrawSafeRectangle(Pens.Red, New Rectangle(New Point(-CInt(_size.Width / 2), -CInt(_size.Height / 2)), _size))
-                    Dim errorFont As New Font("Arial", 12)
+                    Using errorFont As New Font("Arial", 12)
                     Dim errorString As String = "Slot index is out of range."
                     Dim errorStringSize As SizeF = g.MeasureString(errorString, errorFont, Size.Width)
                     ' The text is measured with the item width as its limit, then its rectangle is
                     ' centred on the origin. Sizes are rounded up so the text is not clipped.
                     g.DrawString(errorString, errorFont, Brushes.DarkRed, New Rectangle(New Point(-CInt(Math.Ceiling(errorStringSize.Width / 2)), -CInt(Math.Ceiling(errorStringSize.Height / 2))), New Size(CInt(Math.Ceiling(errorStringSize.Width)), CInt(Math.Ceiling(errorStringSize.Height)))))
+                    End Using
                 End If
         Else
             ' In ring context with no renderer, for example a ring without SlotParameters, nothing
             ' is drawn.
             If Not RingContext Then
                 g.DrawSafeRectangle(Pens.Red, New Rectangle(New Point(-CInt(_size.Width / 2), -CInt(_size.Height / 2)), _size))
-                Dim errorFont As New Font("Arial", 12)
+                Using errorFont As New Font("Arial", 12)
                 Dim errorString As String = "No ring is currently defined for this view."
                 Dim errorStringSize As SizeF = g.MeasureString(errorString, errorFont, Size.Width)
                 g.DrawString(errorString, errorFont, Brushes.DarkRed, New Rectangle(New Point(-CInt(Math.Ceiling(errorStringSize.Width / 2)), -CInt(Math.Ceiling(errorStringSize.Height / 2))), New Size(CInt(Math.Ceiling(errorStringSize.Width)), CInt(Math.Ceiling(errorStringSize.Height)))))
+                End Using
             End If
         End If
 
@@ -731,9 +733,9 @@ Partial Public Class SlotViewItem
             If ringWithSlotIndex Is Nothing Then Return
             ' Mod binds tighter than subtraction, so this is 360 minus the remainder. A product of
             ' 90 gives 270, a product of 0 gives 360 rather than 0, and -90 gives 450.
-            _slotPatternRenderer.BaseRotation = 360 - ringWithSlotIndex.Azimuth * 57.29637504933854 Mod 360
+            _slotPatternRenderer.BaseRotation = 360 - ringWithSlotIndex.Azimuth * (180 / Math.PI) Mod 360
         ElseIf _alignToRing AndAlso Not _slotIndex.HasValue AndAlso _ring IsNot Nothing Then
-            _slotPatternRenderer.BaseRotation = 360 - _ring.Azimuth * 57.29637504933854 Mod 360
+            _slotPatternRenderer.BaseRotation = 360 - _ring.Azimuth * (180 / Math.PI) Mod 360
         Else
             _slotPatternRenderer.BaseRotation = 0.0F
         End If
@@ -768,8 +770,6 @@ Partial Public Class SlotViewItem
         showScaleRatioItem.Category = My.Resources.UI_Strings.str_Slot
         _propertySettingsList.Add(showScaleRatioItem)
 
-        MyBase.buildPropertySettingsList()
-
         Dim showHoleLabelItem As New PropertySettings("ShowHoleLabels")
         showHoleLabelItem.DisplayName = My.Resources.UI_Strings.str_Show_Hole_Labels
         showHoleLabelItem.Description = My.Resources.UI_Strings.str_Display_the_name_associated_with_each
@@ -799,8 +799,6 @@ Partial Public Class SlotViewItem
         delayLabelFontItem.Description = My.Resources.UI_Strings.str_The_font_used_in_displaying_the_Delay
         delayLabelFontItem.Category = My.Resources.UI_Strings.str_Delays
         _propertySettingsList.Add(delayLabelFontItem)
-
-        MyBase.buildPropertySettingsList()
 
         Dim delayLabelFontColorItem As New PropertySettings("DelayLabelColor")
         delayLabelFontColorItem.DisplayName = My.Resources.UI_Strings.str_Delay_Font_Color
