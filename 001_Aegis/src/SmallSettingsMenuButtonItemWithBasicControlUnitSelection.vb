@@ -270,6 +270,7 @@ Public Class SmallSettingsMenuButtonItemWithBasicControlUnitSelection
             If _units <> value Then
                 _units = value
                 OnPropertyChanged("Units")
+                ToggleUnits(_units)
             End If
         End Set
     End Property
