@@ -93,7 +93,9 @@ Public Class SplitMeshByPlaneState
 
         If Not items.Count = 1 Then
             If items.Count > 1 Then
-                Throw New Exception("")
+                For Each item In items
+                    ViewportControl.deSelect(item)
+                Next
             End If
             Exit Sub
         End If
