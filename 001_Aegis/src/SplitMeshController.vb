@@ -172,7 +172,10 @@ Partial Public Class SplitMeshController
     Private Sub SplitterCompleted(syncContext As SynchronizationContext, resultMeshes As List(Of AegisMesh))
         ' The splitter raises this on its worker thread, so the result and the event are queued
         ' onto the captured context instead of being run here.
+        Dim source As CancellationTokenSource = _tokenSource
         syncContext.Post(Sub()
+                             ' A cancel made after this was queued has already been reported.
+                             If source IsNot Nothing AndAlso source.IsCancellationRequested Then Return
                              GeneratedMeshes = resultMeshes
                              ' Dropping the token source means a later cancel only clears the
                              ' results and raises the canceled event.
