@@ -67,7 +67,7 @@ Public Class SplitMeshExportController
         End Set
     End Property
 
-    Public Const PI_VOLUME_GENERATION_CONTROLLER As String = "VolumeGenerationController"
+    Public Const PI_VOLUME_GENERATION_CONTROLLER As String = "SplitMeshController"
 
     Private _viewportController As BMECADViewportController
     Public Property ViewportController As BMECADViewportController
