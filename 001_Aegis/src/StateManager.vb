@@ -77,6 +77,9 @@ Public Class StateManager
             ' With no successor the method returns here, so the camera restore below runs only
             ' when nothing was active.
             If s Is Nothing Then
+                If viewport IsNot Nothing Then
+                    viewport.CancelContextMenuItemVisible = False
+                End If
                 Return
             End If
         End If
