@@ -13,6 +13,8 @@ Partial Public Class StatisticsGrid
             first_row.CellStyles.Default.Font = New Font(Me.Font, FontStyle.Bold)
         End If
 
+        If sv Is Nothing Then Return
+
         For Each row As GridRow In sv.Rows
             For Each cell As GridCell In row.Cells
                 If cell.IsReadOnly Then
