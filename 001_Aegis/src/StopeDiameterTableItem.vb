@@ -221,7 +221,7 @@ Public Class PerStopeDiameterTableHeader
     Public Overrides Function ToString() As String
         ' Header text, when set, takes precedence over both fallbacks.
         If String.IsNullOrEmpty(_headerText) AndAlso Value = TableField.Blank Then
-            Return "Test"
+            Return TypeDescriptor.GetConverter(GetType(TableField)).ConvertToString(TableField.Blank)
         ElseIf _headerText Is Nothing OrElse _headerText = String.Empty Then
             Return My.Resources.UI_Strings.str_Diameter_Data
         End If
