@@ -89,9 +89,11 @@ Public Class StopeLayoutParametersControl2
         '
         RemoveHandler _StopeLayoutParametersBacking.PropertyChanged, AddressOf appliedDataModel_PropertyChanged
 
-        ' The panel only refreshes for this property name. Edits to StartDump or the azimuths on
-        ' the model do not update the textboxes here.
-        If String.Compare(dataModelEventHandler.PropertyName, STOPE_LAYOUT_PARAMETERS_PROPERTY_IDENTIFIER) = 0 Then
+        ' The panel refreshes the dump textboxes for dump or drill rig changes and the azimuth
+        ' textboxes for azimuth changes on the model.
+        If String.Compare(dataModelEventHandler.PropertyName, NameOf(StopeLayoutParameters.StartDump)) = 0 OrElse
+           String.Compare(dataModelEventHandler.PropertyName, NameOf(StopeLayoutParameters.EndDump)) = 0 OrElse
+           String.Compare(dataModelEventHandler.PropertyName, NameOf(StopeLayoutParameters.DrillRig)) = 0 Then
             If Not StopeLayoutParameters.DrillRig Is Nothing Then
                 StartDumpTextbox.AngularConvention = _StopeLayoutParametersBacking.DrillRig.DumpAngularConvention
                 EndDumpTextbox.AngularConvention = _StopeLayoutParametersBacking.DrillRig.DumpAngularConvention
@@ -100,7 +102,8 @@ Public Class StopeLayoutParametersControl2
 
         End If
 
-        If String.Compare(dataModelEventHandler.PropertyName, STOPE_LAYOUT_PARAMETERS_PROPERTY_IDENTIFIER) = 0 Then
+        If String.Compare(dataModelEventHandler.PropertyName, NameOf(StopeLayoutParameters.StartAzimuthDegrees)) = 0 OrElse
+           String.Compare(dataModelEventHandler.PropertyName, NameOf(StopeLayoutParameters.EndAzimuthDegrees)) = 0 Then
             updateAzimuthUI()
 
         End If
