@@ -1013,21 +1013,12 @@ Partial Public Class StopeRenderer2D
         _holeLinesToSelect = New List(Of Tuple(Of LineSegmentF, Hole))()
         _slotOutlines = New List(Of PathF)()
 
-        If _rings Is Nothing Then
-            Return
-        End If
-
         ' The lazily computed centres are dropped here, so the next read of RingMarkersCenterPoint
         ' or CenterOfReferenceLines recomputes them from the new geometry.
         _ringCenter = Nothing
         _segmentsBounds = Nothing
         _referenceCenter = Nothing
-        Dim pivotLines As New Dictionary(Of RingEntity, Line)()
-        ' Rings are visited in enumeration order. That order decides the alternating id ends and
-        ' which ring names a shared pivot position.
-        For i As Integer = 0 To _rings.Count() - 1
-            SetupRing(_rings.ElementAtOrDefault(i), pivotLines)
-        Next
+        _burdenCircleOverlay = Nothing
 
         _referenceLinePoints = New List(Of PointF)()
         If _referenceLine IsNot Nothing Then
@@ -1035,6 +1026,17 @@ Partial Public Class StopeRenderer2D
                 _referenceLinePoints.Add(To2d(pt))
             Next
         End If
+
+        If _rings Is Nothing Then
+            Return
+        End If
+
+        Dim pivotLines As New Dictionary(Of RingEntity, Line)()
+        ' Rings are visited in enumeration order. That order decides the alternating id ends and
+        ' which ring names a shared pivot position.
+        For i As Integer = 0 To _rings.Count() - 1
+            SetupRing(_rings.ElementAtOrDefault(i), pivotLines)
+        Next
 
         ' The overlay is built only after all rings have added their marker segments, so it sees
         ' every marker at once.
@@ -1091,7 +1093,9 @@ Partial Public Class StopeRenderer2D
         ' NotShown is selected, offset from the marker centre by TimingTextOffset pixels.
         Dim timings As String = markedHole.GetTimingsString(DelayRoundingProvider, ShowDelayType)
         If ShowDelayType <> TableSortOptions.RingDelayTypeFilter.NotShown Then
-            g.DrawString(timings, TimingTextFont, New SolidBrush(TimingTextFontColor), coords(0).X + TimingTextOffset.X, coords(0).Y + TimingTextOffset.Y)
+            Using timingBrush As New SolidBrush(TimingTextFontColor)
+                g.DrawString(timings, TimingTextFont, timingBrush, coords(0).X + TimingTextOffset.X, coords(0).Y + TimingTextOffset.Y)
+            End Using
         End If
     End Sub
 
@@ -1412,6 +1416,7 @@ Partial Public Class StopeRenderer2D
                         ' The text is centred on the computed point by subtracting half its
                         ' measured size.
                         g.DrawString(ring.Id, Font, textBrush, New PointF(textCenter.X - ssize.Width / 2.0F, textCenter.Y - ssize.Height / 2.0F))
+                        textBrush.Dispose()
                     End If
                 End If
             End If
@@ -1536,7 +1541,9 @@ Partial Public Class StopeRenderer2D
         End If
 
         Dim diameter As Single = 2 * radius
-        g.FillEllipse(New SolidBrush(fillColor), x - radius, y - radius, diameter, diameter)
+        Using fillBrush As New SolidBrush(fillColor)
+            g.FillEllipse(fillBrush, x - radius, y - radius, diameter, diameter)
+        End Using
     End Sub
 
     Private Sub SurveyedPivots(g As Graphics, m As Drawing2D.Matrix, pivots As List(Of PointF), pivotPoints As List(Of PointF), outlineColor As Color, pivotThickness As Single, pivotOffset As Single)
@@ -2404,9 +2411,9 @@ Partial Public Class StopeRenderer2D
             End If
 
             Dim intersectionCharge As Charge = ChargeAtIntersection
-            If intersectionCharge Is Nothing Then
-                ' A hole with no charge at the drawn point gets the empty icon mapping rather than
-                ' Nothing.
+            If intersectionCharge Is Nothing OrElse intersectionCharge.Explosive Is Nothing Then
+                ' A hole with no charge, or no explosive, at the drawn point gets the empty icon
+                ' mapping rather than Nothing.
                 Return ExplosiveIconSettings.EmptyIconMapping.Icon
             End If
 
