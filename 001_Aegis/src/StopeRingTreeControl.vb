@@ -71,7 +71,7 @@ Public Class StopeRingTreeControl
                         r_node.Text = r_enti.Id
                         r_node.Tag = r_enti
 
-                        If Me.DisplayHoles = True Then
+                        If Me.DisplayHoles = True AndAlso r_enti.Ring.Holes IsNot Nothing Then
                             For Each h In r_enti.Ring.Holes
                                 Dim h_node = New TreeNode
                                 h_node.Text = h.Id
