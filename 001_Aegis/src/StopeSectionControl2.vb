@@ -470,7 +470,7 @@ Public MustInherit Class StopeSectionControl2
                     AddHandler _cadEntities.ElementPropertyChanged, AddressOf cadentitiesPropertyChanged
                 End If
 
-                RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("CADEntities"))
+                RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(CAD_ENTITIES_PROPERTY_IDENTIFIER))
             End If
         End Set
     End Property
@@ -639,7 +639,9 @@ Public MustInherit Class StopeSectionControl2
 
                 If Not Me._sectionRenderer Is Nothing Then
                     Me._sectionRenderer.BlockModelDisplayParameters = Me._blockModeldisplayparameters
+                    Me._sectionRenderer.ClearBlockModelSlice()
                 End If
+                ClearSliceBuffer()
 
                 RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("BlockModelDisplayParameters"))
             End If
@@ -911,9 +913,8 @@ Public MustInherit Class StopeSectionControl2
     Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
         MyBase.OnMouseMove(e)
         If Me._lastMousePosition <> e.Location Then
-            ' Stored in the same coordinates as the renderer bounds, offset by Location when
-            ' self-contained.
-            Me._lastMousePosition = If(Me.ControlSelfContained, New Point(e.Location.X + Me.Location.X, e.Location.Y + Me.Location.Y), e.Location)
+            ' Stored in client coordinates, the same as the measure anchor.
+            Me._lastMousePosition = e.Location
             If Me._measuring Then
                 Invalidate()
             End If
@@ -1062,6 +1063,7 @@ Public MustInherit Class StopeSectionControl2
             offp = -Me._zMin / (Me._zMax - Me._zMin) * 1000
             Me._selected_button_offset = offp
             Me.SectionSlider.Value = CInt(offp)
+            Me._selected_button_offset = Double.NaN
             Me.ClearSliceBuffer()
         End If
 
@@ -1157,7 +1159,7 @@ Public MustInherit Class StopeSectionControl2
     ''' at once. The background worker then repeats the slices with True and replaces the bitmaps.
     ''' </summary>
     Private Sub setupMasked()
-        If Me._sectionRenderer Is Nothing OrElse Not Me.DisplayFieldSlices OrElse Not isFieldDisplayEX.HasFlag() Then Return
+        If Me._sectionRenderer Is Nothing OrElse Me._cadEntities Is Nothing OrElse Not Me.DisplayFieldSlices OrElse Not isFieldDisplayEX.HasFlag() Then Return
 
         Me._sectionRenderer.ClearBlockModelSlice()
         Me._allMaskedBitmaps = New List(Of Tuple(Of Bitmap, RectangleF))
@@ -1240,11 +1242,12 @@ Public MustInherit Class StopeSectionControl2
                         If token.IsCancellationRequested Then Exit For
                         ' The renderer can be dropped while a pass runs. Wait and restart with a
                         ' fresh token and list rather than slice against a missing plane.
-                        If Me._sectionRenderer Is Nothing Then
+                        Dim renderer As SectionRenderer2D = Me._sectionRenderer
+                        If renderer Is Nothing Then
                             Thread.Sleep(200)
                             Continue Do
                         End If
-                        Dim slice As Tuple(Of Bitmap, RectangleF) = field.SliceToBitmap(Me._sectionRenderer.Plane, True)
+                        Dim slice As Tuple(Of Bitmap, RectangleF) = field.SliceToBitmap(renderer.Plane, True)
                         If slice IsNot Nothing Then
                             bitmaps.Add(slice)
                         End If
@@ -1602,6 +1605,9 @@ Public MustInherit Class StopeSectionControl2
     ''' </summary>
     Private Sub MouseStopped()
         If Me._hotObject Is Nothing Then Return
+        If Me._toolTip IsNot Nothing Then
+            Me._toolTip.Dispose()
+        End If
         Me._toolTip = New Global.System.Windows.Forms.ToolTip()
         Me._toolTip.ShowAlways = True
 
