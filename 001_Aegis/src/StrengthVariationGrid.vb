@@ -214,10 +214,11 @@ Partial Public Class StrengthVariationGrid : Inherits StromaGrid : Implements IP
             Return _showGroups
         End Get
         Set(ByVal value As Boolean)
-            ' Changing this rebuilds only the columns; the bound row list stays as it is.
+            ' Changing this rebuilds the columns and then rebinds the row list.
             If _showGroups = value Then Return
             _showGroups = value
             DoInitializeColumns()
+            DoInitializeData()
         End Set
     End Property
 
@@ -461,6 +462,7 @@ Partial Public Class StrengthVariationGrid : Inherits StromaGrid : Implements IP
         PrimaryGrid.Columns.Add(commentsColumn)
 
         'Groups
+        PrimaryGrid.ClearGroup()
         If ShowGroups Then
             ' Rows are grouped by each wrapper's Group text, which UpdateGroups sets.
             PrimaryGrid.SetGroup(groupColumn)
