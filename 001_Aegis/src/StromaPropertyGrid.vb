@@ -170,7 +170,7 @@ Partial Public Class StromaPropertyGrid
             If Contents IsNot Nothing Then
                 AddSettings(Contents.PropertySettingsList)
             End If
-            MyBase.SelectedObject = Contents
+            MyBase.SelectedObject = value
         End Set
     End Property
     Public Shadows Property SelectedObjects As Object()
@@ -507,8 +507,8 @@ Partial Public Class StromaPropertyGrid
                 e.IsConverted = True
                 Return
             Case Else
-                ' The three checks below are not exclusive and run in turn. Each match overwrites
-                ' StringValue, so when more than one applies, the last one decides the shown text.
+                ' The three checks below run in turn. The converter check applies only when neither
+                ' check before it has converted the value.
                 If e IsNot Nothing AndAlso e.TypedValue IsNot Nothing AndAlso TypeOf e.TypedValue Is System.Enum Then
                     Dim EnumValue As System.Enum = DirectCast(e.TypedValue, System.Enum)
                     e.StringValue = LocalizableDescriptionAttribute.GetEnumDescription(EnumValue, 0)
@@ -522,7 +522,7 @@ Partial Public Class StromaPropertyGrid
                 End If
                 ' Nothing is passed for both context and culture, so the converter chooses the
                 ' culture it formats with.
-                If e?.PropertyDescriptor?.Converter IsNot Nothing AndAlso e.PropertyDescriptor.Converter.CanConvertTo(Nothing, GetType(System.String)) Then
+                If Not e.IsConverted AndAlso e?.PropertyDescriptor?.Converter IsNot Nothing AndAlso e.PropertyDescriptor.Converter.CanConvertTo(Nothing, GetType(System.String)) Then
                     e.StringValue = e.PropertyDescriptor.Converter.ConvertToString(Nothing, Nothing, e.TypedValue)
                     e.IsConverted = True
                 End If
@@ -851,10 +851,10 @@ Partial Public Class StromaPropertyGrid
                     e.TypedValue = LocalizableDescriptionAttribute.GetEnumeration(e.StringValue, e.PropertyDescriptor.PropertyType)
                     e.IsConverted = True
                 End If
-                ' This runs after the enum lookup whenever the descriptor has a converter, and its
-                ' result replaces TypedValue. ConvertFromString can throw for text the converter
+                ' This runs only when the enum lookup has not converted the value and the
+                ' descriptor has a converter. ConvertFromString can throw for text the converter
                 ' cannot parse, and nothing here catches it.
-                If e?.PropertyDescriptor?.Converter IsNot Nothing Then
+                If Not e.IsConverted AndAlso e?.PropertyDescriptor?.Converter IsNot Nothing Then
                     e.TypedValue = e.PropertyDescriptor.Converter.ConvertFromString(Nothing, Nothing, e.StringValue)
                     e.IsConverted = True
                 End If
