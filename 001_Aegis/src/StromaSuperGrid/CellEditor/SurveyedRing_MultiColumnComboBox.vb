@@ -25,12 +25,12 @@ Public Class SurveyedRing_MultiColumnComboBox
         For Each row As DevComponents.DotNetBar.SuperGrid.GridRow In EditorCell.GridPanel.Rows
             Dim otherMatch As RingMatch = CType(row.DataItem, RingMatch)
 
-            If otherMatch.PlannedRing IsNot Nothing AndAlso String.Equals(otherMatch.PlannedRing.Id, plannedRing.Id) AndAlso otherMatch.SurveyedRing IsNot Nothing Then
+            If plannedRing IsNot Nothing AndAlso otherMatch.PlannedRing IsNot Nothing AndAlso String.Equals(otherMatch.PlannedRing.Id, plannedRing.Id) AndAlso otherMatch.SurveyedRing IsNot Nothing Then
                 e.Node.Enabled = False
                 Return
             End If
 
-            If otherMatch.SurveyedRing IsNot Nothing AndAlso String.Equals(otherMatch.SurveyedRing.Id, surveyedRing.Id) AndAlso otherMatch.PlannedRing IsNot Nothing Then
+            If surveyedRing IsNot Nothing AndAlso otherMatch.SurveyedRing IsNot Nothing AndAlso String.Equals(otherMatch.SurveyedRing.Id, surveyedRing.Id) AndAlso otherMatch.PlannedRing IsNot Nothing Then
                 e.Node.Enabled = False
                 Return
             End If
