@@ -103,6 +103,7 @@ Public Class SurveyedHolesManualImportGridSettings
         Dim return_val As New SurveyedHolesManualImportGridSettings With {
             .ShowTrailingZeros = Me.ShowTrailingZeros,
             .Units = Me.Units,
+            .IsProjectMetric = Me.IsProjectMetric,
             .NumDecimalDigits = Me.NumDecimalDigits
             }
 
