@@ -117,9 +117,9 @@ Partial Public Class SurveyedHoles_FileImportForm2
     Private Sub LoadFiles(files As String())
         If files.Any(Function(f) f.EndsWith(ProjectConstants.Aegis_SurveyHolesFileEntenstion, StringComparison.InvariantCultureIgnoreCase)) Then
             _RingReaders = New UU_IO.SurveyedHolesXMLReader2()
-        ElseIf files.Any(Function(f) f.EndsWith(ProjectConstants.Iredes_SurveyHolesFileEntenstion)) Then
+        ElseIf files.Any(Function(f) f.EndsWith(ProjectConstants.Iredes_SurveyHolesFileEntenstion, StringComparison.InvariantCultureIgnoreCase)) Then
             _RingReaders = New UU_IO.SurveyedHolesIREDESReader()
-        ElseIf files.Any(Function(f) f.EndsWith(ProjectConstants.Csv_SurveyHolesFileEntenstion)) Then
+        ElseIf files.Any(Function(f) f.EndsWith(ProjectConstants.Csv_SurveyHolesFileEntenstion, StringComparison.InvariantCultureIgnoreCase)) Then
             _RingReaders = New UU_IO.SurveyedHoleCSVPoint()
         End If
         If _RingReaders Is Nothing Then Return

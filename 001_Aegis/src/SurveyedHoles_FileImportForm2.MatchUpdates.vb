@@ -269,15 +269,15 @@ Partial Public Class SurveyedHoles_FileImportForm2
         End If
         UpdateStatusAndLicense()
 
-        ' The first rule that matches wins, and its reader loads every selected file. Only this
-        ' extension check ignores case. If no rule matches, _reader keeps its previous value.
+        ' The first rule that matches wins, and its reader loads every selected file. The
+        ' extension checks ignore case. If no rule matches, _reader keeps its previous value.
         If selectedFiles.Where(Function(f) f.EndsWith(ProjectConstants.Aegis_SurveyHolesFileEntenstion, StringComparison.InvariantCultureIgnoreCase)).Count() > 0 Then
             _isIredesXml = False
             _reader = New SurveyedHolesXMLReader2
-        ElseIf selectedFiles.Where(Function(f) f.EndsWith(ProjectConstants.Iredes_SurveyHolesFileEntenstion)).Count() > 0 Then
+        ElseIf selectedFiles.Where(Function(f) f.EndsWith(ProjectConstants.Iredes_SurveyHolesFileEntenstion, StringComparison.InvariantCultureIgnoreCase)).Count() > 0 Then
             _isIredesXml = True
             _reader = New UU_IO.SurveyedHolesIREDESReader()
-        ElseIf selectedFiles.Where(Function(f) f.EndsWith(ProjectConstants.Csv_SurveyHolesFileEntenstion)).Count() > 0 Then
+        ElseIf selectedFiles.Where(Function(f) f.EndsWith(ProjectConstants.Csv_SurveyHolesFileEntenstion, StringComparison.InvariantCultureIgnoreCase)).Count() > 0 Then
             _isIredesXml = False
             _reader = New UU_IO.SurveyedHoleCSVPoint
         End If

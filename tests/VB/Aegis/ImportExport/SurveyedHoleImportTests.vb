@@ -74,6 +74,16 @@ Namespace Aegis.ImportExport
         End Sub
 
         <Fact>
+        Public Sub AFileWhoseExtensionIsInCapitalsIsRead()
+            Dim file = Path.Combine(_folder, "SURVEY.CSV")
+            IO.File.Move(SurveyFile("R1,H1,0,0,0", "R1,H1,0,0,10"), file)
+            Using form As New Global.Aegis.SurveyedHoles_FileImportForm2(NewSettings())
+                Import(form, file)
+                Assert.Equal({file}, form.Filenames)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub AFileWithABadRecordIsRefusedWithTheProgramsMessage()
             Dim settings = NewSettings()
             Dim file = SurveyFile("R1,H1,0,0,0", "R1,H1,zero,0,10")
