@@ -201,8 +201,8 @@ Partial Public Class SurveyedHoles_FileImportForm2 : Inherits ChildFormSuperClas
         ' The reference-line message replaces whatever text was set above.
         If Not String.IsNullOrEmpty(OutStr6) Then DirectCast(StromaSuperGrid_Rings.PrimaryGrid.Footer, GridTextRow).Text = OutStr6
 
-        ' Visibility ignores OutStr6, so a reference-line message alone leaves the footer hidden.
-        StromaSuperGrid_Rings.PrimaryGrid.Footer.Visible = Not (String.IsNullOrEmpty(OutStr7) AndAlso String.IsNullOrEmpty(OutStr3) AndAlso String.IsNullOrEmpty(OutStr5))
+        ' Visibility includes OutStr6, so a reference-line message alone also shows the footer.
+        StromaSuperGrid_Rings.PrimaryGrid.Footer.Visible = Not (String.IsNullOrEmpty(OutStr7) AndAlso String.IsNullOrEmpty(OutStr3) AndAlso String.IsNullOrEmpty(OutStr5) AndAlso String.IsNullOrEmpty(OutStr6))
 
     End Sub
 
