@@ -525,7 +525,10 @@ Partial Public Class SurveyedHoles_FileImportForm2
                 ' added. It looks up CAD_context by the surveyed ring ID given to the new ring.
                 If match.SurveyedRing IsNot Nothing AndAlso match.PlannedRing Is Nothing Then
                     ProjectSurveyedRing(newRing)
-                    newRing = New RingEntity(newRing.Ring)
+                    Dim ProjectedRing As New RingEntity(newRing.Ring)
+                    ProjectedRing.EditState = newRing.EditState
+                    ProjectedRing.Downholes = newRing.Downholes
+                    newRing = ProjectedRing
                 End If
                 RingSetWithData_generated.RingEntities.Add(newRing) 'This is == generate a linear list from dict
                 newRing.ReOrderHoles()
