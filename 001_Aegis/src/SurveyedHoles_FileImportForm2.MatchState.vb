@@ -167,7 +167,7 @@ Partial Public Class SurveyedHoles_FileImportForm2
     Private Sub aoyf()
         If aowo Is Nothing Then Return
 
-        For Each ringMatch In aowo.Where(Function(u) u Is Nothing)
+        For Each ringMatch In aowo.Where(Function(u) u IsNot Nothing)
             apbo(ringMatch.PlannedRing, ringMatch.SurveyedRing)
 
             For Each holeMatch As HoleMatch In aowr(ringMatch)
