@@ -390,6 +390,8 @@ Partial Public Class SurveyedHoles_FileImportForm2
             ' An excluded ring shows an empty hole grid. Its hole matches stay in
             ' mHoleMatchesByRing, so including the ring again brings them back.
             If Not ring.IncludeRing Then StromaSuperGrid_Holes.DataSource = Nothing
+        Else
+            StromaSuperGrid_Holes.DataSource = Nothing
         End If
 
         StromaSuperGrid_Holes.PrimaryGrid.InitialSelection = DevComponents.DotNetBar.SuperGrid.RelativeSelection.None
