@@ -258,6 +258,7 @@ Partial Public Class SurveyedHoles_FileImportForm2
         ' Modal, unlike the colour options, so this form waits until the overlay settings dialog
         ' closes.
         optionsDialog.ShowDialog(Me)
+        optionsDialog.Dispose()
     End Sub
 
     Private Sub Picker_SelectedColorChanged(sender As Object, e As EventArgs)
