@@ -307,6 +307,9 @@ Public Class SurveyedHoles_ManualImport_Controller
                 Return
             End If
 
+            If e.PropertyDescriptor Is Nothing Then
+                Return
+            End If
             Dim prop As String = e.PropertyDescriptor.DisplayName
 
             Select Case prop
@@ -405,7 +408,7 @@ Public Class SurveyedHoles_ManualImport_Controller
             Dim scenarioRegex As New Regex(My.Resources.UI_Strings.str_Surveyed1)
             Dim idMatch As Match = scenarioRegex.Match(newID)
             If idMatch.Success Then
-                Dim numberMatch As Match = Regex.Match(idMatch.Value, My.Resources.UI_Strings.str_Surveyed_Scenario)
+                Dim numberMatch As Match = Regex.Match(idMatch.Value, "\d+")
                 Dim number As Integer
 
                 If numberMatch.Success Then
@@ -443,7 +446,7 @@ Public Class SurveyedHoles_ManualImport_Controller
 
         If mSourceRingSet Is Nothing Then
             mSelectedRingSet = Nothing
-            mRows.Clear()
+            Rows.Clear()
         Else
 
 
@@ -495,7 +498,7 @@ Public Class SurveyedHoles_ManualImport_Controller
                 ' Every entity starts Unedited, and only ModifyRingSet marks it as having imported
                 ' surveys.
                 re.EditState = RingEntity.EditStates.Unedited
-                If Not re.Ring.Slot Is Nothing Then
+                If Not re.Ring Is Nothing AndAlso Not re.Ring.Slot Is Nothing Then
 
                     For Each h As Hole In re.Ring.Slot.Holes
                         If Not h.Id.Contains(re.Ring.Slot.Id) Then
@@ -586,7 +589,7 @@ Public Class SurveyedHoles_ManualImport_Controller
 
         Rows.Clear()
         For Each r As RingEntity In mSelectedRingSet.RingEntities
-            If Not r.Ring Is Nothing OrElse Not r.Ring.Holes Is Nothing Then
+            If Not r.Ring Is Nothing AndAlso Not r.Ring.Holes Is Nothing Then
                 For Each h As Hole In r.Ring.Holes
                     Dim plane As New CoordinatePlane3(r.Ring.plane)
                     Rows.Add(New BindingEntry(h))
@@ -647,18 +650,16 @@ Public Class SurveyedHoles_ManualImport_Controller
                 Dim newLength As Double = If(Double.IsNaN(InBE.NewLength), 0, InBE.NewLength)
                 Dim newRot As Double = InBE.NewRotation
                 Dim newRot1 As Double
-                ' Rotation is shifted by a quarter turn and wrapped: inputs in [0, 3π/2) gain π/2
-                ' and all others lose 3π/2, e.g. 1.0 gives 2.5708 and 5.0 gives 0.2876. The result
-                ' then goes through AngleConvention.Convert from Degree to Radian, and a NaN from
-                ' that becomes 0.
+                ' Rotation (radians) is shifted by a quarter turn and wrapped: inputs in [0, 3π/2)
+                ' gain π/2 and all others lose 3π/2, e.g. 1.0 gives 2.5708 and 5.0 gives 0.2876. A
+                ' NaN from that becomes 0.
                 If newRot >= 0 AndAlso newRot < 4.71238898038469 Then
                     newRot1 = newRot + 1.5707963267948966
                 Else
                     newRot1 = newRot - 4.71238898038469
                 End If
 
-                Dim newRot2 As Double = AngleConvention.Convert(newRot1, AngleConvention.Unit.Degree, AngleConvention.Unit.Radian)
-                Dim newRot3 As Double = If(Double.IsNaN(newRot2), 0, newRot2)
+                Dim newRot3 As Double = If(Double.IsNaN(newRot1), 0, newRot1)
                 InBE.Hole.ConvertToSurveyedHoleWithNewCollarLengthAndRotation(newCollar, newLength, newRot3, GetChargeRuleType, "")
 
             End If
