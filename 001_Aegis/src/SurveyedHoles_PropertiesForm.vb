@@ -22,6 +22,8 @@ Public Class SurveyedHoles_PropertiesForm
             If _Activeringset IsNot Nothing AndAlso _Activeringset.SurveyedHoleInformation IsNot Nothing Then
                 If _BindingList Is Nothing Then
                     _BindingList = New BindingList(Of SurveyedHoleData)
+                Else
+                    _BindingList.Clear()
                 End If
                 ' same object as standard list
                 For Each info As SurveyedHoleData In _Activeringset.SurveyedHoleInformation
@@ -34,9 +36,9 @@ Public Class SurveyedHoles_PropertiesForm
                     Me.Text = String.Format(My.Resources.UI_Strings.str_Surveyed_Holes_Imported_Into, _Activeringset.ID)
                 End If
             End If
-            ' Listeners get "SurveyedHoleInformation" as the property name, even when the new
+            ' Listeners get ACTIVERINGSET_PROPERTY_IDENTIFIER as the property name, even when the new
             ' value is Nothing or has no surveyed hole information.
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("SurveyedHoleInformation"))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(ACTIVERINGSET_PROPERTY_IDENTIFIER))
         End Set
         Get
             Return _Activeringset
@@ -61,13 +63,16 @@ Public Class SurveyedHoles_PropertiesForm
         With StromaSuperGrid1.PrimaryGrid
             .InitialSelection = DevComponents.DotNetBar.SuperGrid.RelativeSelection.DataRow1
             .Title = New DevComponents.DotNetBar.SuperGrid.GridTitle(My.Resources.UI_Strings.str_Surveyed_Hole_Information)
-            .Columns.Add(New DevComponents.DotNetBar.SuperGrid.GridColumn(My.Resources.UI_Strings.str_Imported_By) With {.DataPropertyName = "ImportedBy", .ReadOnly = True, .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.DisplayedCells})
-            .Columns.Add(New DevComponents.DotNetBar.SuperGrid.GridColumn(My.Resources.UI_Strings.str_Imported_On) With {.DataPropertyName = "ImportedDateTime", .ReadOnly = True, .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.DisplayedCells})
-            .Columns.Add(New DevComponents.DotNetBar.SuperGrid.GridColumn(My.Resources.UI_Strings.str_Filename) With {.DataPropertyName = "SourceFileName", .ReadOnly = True, .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill})
-            .Columns.Add(New DevComponents.DotNetBar.SuperGrid.GridColumn() With {.DataPropertyName = "FileContents", .Visible = False})
+            If .Columns.Count = 0 Then
+                .Columns.Add(New DevComponents.DotNetBar.SuperGrid.GridColumn(My.Resources.UI_Strings.str_Imported_By) With {.DataPropertyName = "ImportedBy", .ReadOnly = True, .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.DisplayedCells})
+                .Columns.Add(New DevComponents.DotNetBar.SuperGrid.GridColumn(My.Resources.UI_Strings.str_Imported_On) With {.DataPropertyName = "ImportedDateTime", .ReadOnly = True, .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.DisplayedCells})
+                .Columns.Add(New DevComponents.DotNetBar.SuperGrid.GridColumn(My.Resources.UI_Strings.str_Filename) With {.DataPropertyName = "SourceFileName", .ReadOnly = True, .AutoSizeMode = DevComponents.DotNetBar.SuperGrid.ColumnAutoSizeMode.Fill})
+                .Columns.Add(New DevComponents.DotNetBar.SuperGrid.GridColumn() With {.DataPropertyName = "FileContents", .Visible = False})
+            End If
         End With
 
         ' The handler is attached only here, once the grid has its data and columns.
+        RemoveHandler StromaSuperGrid1.SelectionChanged, AddressOf OnStromaGridSelectionChanged
         AddHandler StromaSuperGrid1.SelectionChanged, AddressOf OnStromaGridSelectionChanged
 
     End Sub
