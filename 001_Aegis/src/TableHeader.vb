@@ -136,7 +136,7 @@ Public MustInherit Class TableHeader
    Private _Units As UnitType
 
    <LocalizableDisplayName("str_Units"),
-   Description("str_The_units_to_display_the_column_value")>
+   LocalizableDescription("str_The_units_to_display_the_column_value")>
    Public Property Units As UnitType
       Get
          Return _Units
