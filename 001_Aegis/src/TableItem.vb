@@ -694,12 +694,24 @@ Public MustInherit Class TableItem
 #Region "DPI Scaling"
 
 
+    Private _scaledFont As Font
+    Private _scaledFontSource As Font
+    Private _scaledFontScale As Single
+
     'A crude mechanism to allow some handling of DPI changes:
     Private Function ScaledFont() As Font
-        ' A new Font is built on every call. _fontScale starts at zero, and a Font cannot be
+        ' A new Font is built only when Font or the scale factor changes, and the previous one is
+        ' disposed. _fontScale starts at zero, and a Font cannot be
         ' created with a zero or negative size. ScaleFont must therefore be called with a positive
         ' factor before any Measure or Draw.
-        Return New Font(Font.FontFamily, Font.Size * _fontScale, Font.Style, Font.Unit, Font.GdiCharSet, Font.GdiVerticalFont)
+        If _scaledFont Is Nothing OrElse _scaledFontSource IsNot Font OrElse _scaledFontScale <> _fontScale Then
+            Dim previous As Font = _scaledFont
+            _scaledFont = New Font(Font.FontFamily, Font.Size * _fontScale, Font.Style, Font.Unit, Font.GdiCharSet, Font.GdiVerticalFont)
+            _scaledFontSource = Font
+            _scaledFontScale = _fontScale
+            If previous IsNot Nothing Then previous.Dispose()
+        End If
+        Return _scaledFont
     End Function
 
     Private _fontScale As Single
