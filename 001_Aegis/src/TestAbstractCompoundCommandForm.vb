@@ -10,6 +10,8 @@ Public Class TestAbstractCompoundCommandForm
 
     Private _form_vm As CreateAUCCNumberAndConductorsCommandViewModel
 
+    Private _frame_created As Boolean
+
     Private Sub list_testing_parameters_SelectedIndexChanged(sender As Object, e As EventArgs) Handles list_testing_parameters.SelectedIndexChanged
         ' The index is stored directly as the enum, so the list items must stay in the order of
         ' the enum's numeric values. No selection gives -1, which is stored as is.
@@ -24,8 +26,8 @@ Public Class TestAbstractCompoundCommandForm
             If Not _form_vm.IsFormSupposedToClose Then
                 e.Cancel = True
             End If
-        ElseIf Not e.Cancel Then
-            ' Reached when no command is busy and no other handler has cancelled the close.
+        ElseIf Not e.Cancel AndAlso _frame_created Then
+            ' Reached when no command is busy, no other handler has cancelled the close and a frame was created.
             MessageBox.Show(Me, $"A frame associated to this form has been successfully created (ID: {_form_vm.Result}).", "Frame Creation Succeeded", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
     End Sub
@@ -52,6 +54,7 @@ Public Class TestAbstractCompoundCommandForm
 
         ' A Nothing result leaves the form open.
         If result IsNot Nothing AndAlso result.Success Then
+            _frame_created = False
             Me.Close()
         End If
     End Sub
@@ -60,6 +63,7 @@ Public Class TestAbstractCompoundCommandForm
         Dim result As CommandResult = Await _form_vm.OKAction()
 
         If result.Success Then
+            _frame_created = True
             Me.Close()
         Else
             ' An interrupted run shows no message; a cancelled one closes the form even after the
@@ -69,6 +73,7 @@ Public Class TestAbstractCompoundCommandForm
             End If
 
             If result.Cancelled Then
+                _frame_created = False
                 Me.Close()
             End If
         End If
@@ -82,6 +87,7 @@ Public Class TestAbstractCompoundCommandForm
         Dim result As CommandResult = Await _form_vm.ApplyAction()
 
         If result.Success Then
+            _frame_created = True
             ' A successful Apply keeps the form open for further runs unless the view model asks
             ' for it to close.
             If _form_vm.IsFormSupposedToClose Then
@@ -93,6 +99,7 @@ Public Class TestAbstractCompoundCommandForm
             End If
 
             If result.Cancelled Then
+                _frame_created = False
                 Me.Close()
             End If
         End If
@@ -358,7 +365,7 @@ Public Class TestAbstractCompoundCommandForm
 
             ' Example: a target of 1000 adds TestExceptionWithOverriddenErrorMessage; 999.5 and 0
             ' add nothing.
-            If _command_target_value.EffectivelyEquals(1000) AndAlso Not _command_target_value.EffectivelyZero Then
+            If _command_target_value.EffectivelyEquals(Math.Round(_command_target_value)) AndAlso Not _command_target_value.EffectivelyZero Then
                 all_errors.Add(AbstractUndoableCommand.ErrorCodes.TestExceptionWithOverriddenErrorMessage)
             End If
 
