@@ -120,8 +120,8 @@ Public Class TextItem
                 _rotation = -360
             Else
                 _rotation = value
-                OnPropertyChanged(ROTATION_PROPERTY_IDENTIFIER)
             End If
+            OnPropertyChanged(ROTATION_PROPERTY_IDENTIFIER)
         End Set
     End Property
     Private _rotation As Single
@@ -380,11 +380,12 @@ Public Class TextItem
 
         Using textBrush = New SolidBrush(_textColor)
             If _symbolResolver IsNot Nothing Then
-                If Not (String.IsNullOrEmpty(_symbolResolver.Text) OrElse ScaledFont() Is Nothing) Then
+                If Not String.IsNullOrEmpty(_symbolResolver.Text) Then
+                    Dim drawFont = ScaledFont()
 
                     ' Size is passed as the layout box, so the text wraps to the item width. Only
                     ' the measured height is used for vertical placement.
-                    Dim stringSize = g.MeasureString(_symbolResolver.ParsedText, ScaledFont(), Size, _format)
+                    Dim stringSize = g.MeasureString(_symbolResolver.ParsedText, drawFont, Size, _format)
                     g.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
                     ' With Size height 40 and text height 12, startY starts at -20 (top). Bottom
                     ' gives -20 + 28 = 8, and Center gives -20 + 14 = -6.
@@ -396,7 +397,8 @@ Public Class TextItem
                         startY += (Size.Height - stringSize.Height) / 2
                     End If
 
-                    g.DrawString(_symbolResolver.ParsedText, ScaledFont(), textBrush, New RectangleF(New PointF(-_size.Width / 2, startY), New SizeF(Size.Width, stringSize.Height)), _format)
+                    g.DrawString(_symbolResolver.ParsedText, drawFont, textBrush, New RectangleF(New PointF(-_size.Width / 2, startY), New SizeF(Size.Width, stringSize.Height)), _format)
+                    drawFont.Dispose()
                 End If
             End If
         End Using
