@@ -46,9 +46,13 @@ Partial Public Class ThreadedMeshSplitter
     Private Sub GenerateMeshes(mesh_to_split As AegisMesh, planes As List(Of SplitMeshPlaneItem))
         ' Any earlier run is cancelled and joined first, so at most one worker runs; Join blocks
         ' the caller until it exits.
-        If _cancellation_token_source IsNot Nothing AndAlso Me._thread IsNot Nothing Then
-            If _cancellation_token_source IsNot Nothing Then
-                _cancellation_token_source.Cancel()
+        Dim previous_source As CancellationTokenSource = _cancellation_token_source
+        If Me._thread IsNot Nothing Then
+            If previous_source IsNot Nothing Then
+                Try
+                    previous_source.Cancel()
+                Catch ex As ObjectDisposedException
+                End Try
             End If
             Me._thread.Join()
         End If
