@@ -50,6 +50,7 @@ Public Class ThreadedVoxelizer
         If m_token_source IsNot Nothing AndAlso m_thread IsNot Nothing Then
             m_token_source?.Cancel()
             m_thread.Join()
+            m_token_source = New CancellationTokenSource()
         End If
 
         If m_token_source Is Nothing Then
@@ -64,7 +65,7 @@ Public Class ThreadedVoxelizer
     End Sub
 
     Private Sub VoxelizeMeshInternal(ByVal token As CancellationToken)
-        ' Only cancellation is handled here. It raises ProcessCanceled in place of Completed.
+        ' Cancellation raises ProcessCanceled in place of Completed; any other exception raises ErrorOccurred.
         Try
             Dim working_mesh As New AegisMesh(m_mesh)
             working_mesh.FlipOutward()
@@ -72,7 +73,7 @@ Public Class ThreadedVoxelizer
             ' Events are raised on the worker thread. Handlers receive m_ctx so they can post back
             ' to the UI thread.
             RaiseEvent ProgressUpdated(m_ctx, My.Resources.UI_Strings.str_Creating_Grid, 50)
-            Dim bool_grid As BooleanGrid = Me.CreateGrid(m_mesh, m_edge_length)
+            Dim bool_grid As BooleanGrid = Me.CreateGrid(working_mesh, m_edge_length)
             If m_subtract_voids Then
                 RaiseEvent ProgressUpdated(m_ctx, My.Resources.UI_Strings.str_Subtracting_Voids, 75)
                 Dim void_grid As BooleanGrid = Me.CreateGrid(m_void_meshes, bool_grid)
@@ -97,6 +98,8 @@ Public Class ThreadedVoxelizer
             RaiseEvent Completed(m_ctx, cln_mesh)
         Catch ex As OperationCanceledException
             RaiseEvent ProcessCanceled(Me, New EventArgs)
+        Catch ex As Exception
+            RaiseEvent ErrorOccurred(m_ctx, ex.Message, ex)
         End Try
     End Sub
 
