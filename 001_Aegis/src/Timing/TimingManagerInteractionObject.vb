@@ -1,4 +1,5 @@
 Imports System.Collections.ObjectModel
+Imports System.Collections.Specialized
 Imports System.ComponentModel
 Imports Aegis.Revertible.Priming_Point_Operations
 Imports UUBase
@@ -60,6 +61,7 @@ Namespace Timing
         End Property
 
         Private m_SelectedHoles As ObservableCollectionWithElementPropertyChanged(Of Hole)
+        Private ReadOnly m_SelectedHolesCollectionChangedHandler As NotifyCollectionChangedEventHandler = AddressOf OnSelectedHolesCollectionChanged
         Property SelectedHoles As ObservableCollectionWithElementPropertyChanged(Of Hole)
             Get
                 ' Never returns Nothing; an empty collection is created on first read.
@@ -68,17 +70,19 @@ Namespace Timing
             End Get
             Set(value As ObservableCollectionWithElementPropertyChanged(Of Hole))
                 If value Is m_SelectedHoles Then Exit Property
+                If m_SelectedHoles IsNot Nothing Then RemoveHandler DirectCast(m_SelectedHoles, ObservableCollection(Of Hole)).CollectionChanged, m_SelectedHolesCollectionChangedHandler
                 m_SelectedHoles = value
                 ' Priming points are rebuilt from the new holes first, so
                 ' SelectedPrimingPointsChanged is raised before SelectedHolesChanged.
                 SelectedPrimingPoints = New ObservableCollectionWithElementPropertyChanged(Of PrimingPoint)(m_SelectedHoles.GetPrimingPoints)
-                AddHandler DirectCast(m_SelectedHoles, ObservableCollection(Of Hole)).CollectionChanged, AddressOf OnSelectedHolesCollectionChanged
+                AddHandler DirectCast(m_SelectedHoles, ObservableCollection(Of Hole)).CollectionChanged, m_SelectedHolesCollectionChangedHandler
                 If SuspendRaisingEvents Then Exit Property
                 RaiseEvent SelectedHolesChanged(Me)
             End Set
         End Property
 
         Private m_SelectedPrimingPoints As ObservableCollectionWithElementPropertyChanged(Of PrimingPoint)
+        Private ReadOnly m_SelectedPrimingPointsCollectionChangedHandler As NotifyCollectionChangedEventHandler = AddressOf OnSelectedPrimingPointsCollectionChanged
         Property SelectedPrimingPoints As ObservableCollectionWithElementPropertyChanged(Of PrimingPoint)
             Get
                 ' Never returns Nothing; an empty collection is created on first read.
@@ -87,8 +91,9 @@ Namespace Timing
             End Get
             Set(value As ObservableCollectionWithElementPropertyChanged(Of PrimingPoint))
                 If value Is m_SelectedPrimingPoints Then Exit Property
+                If m_SelectedPrimingPoints IsNot Nothing Then RemoveHandler DirectCast(m_SelectedPrimingPoints, ObservableCollection(Of PrimingPoint)).CollectionChanged, m_SelectedPrimingPointsCollectionChangedHandler
                 m_SelectedPrimingPoints = value
-                AddHandler DirectCast(m_SelectedPrimingPoints, ObservableCollection(Of PrimingPoint)).CollectionChanged, AddressOf OnSelectedPrimingPointsCollectionChanged
+                AddHandler DirectCast(m_SelectedPrimingPoints, ObservableCollection(Of PrimingPoint)).CollectionChanged, m_SelectedPrimingPointsCollectionChangedHandler
                 If SuspendRaisingEvents Then Exit Property
                 RaiseEvent SelectedPrimingPointsChanged(Me)
             End Set
