@@ -91,7 +91,6 @@ Partial Class TimingManager
         Me.PanelEx2 = New DevComponents.DotNetBar.PanelEx()
         Me.LabelX2 = New DevComponents.DotNetBar.LabelX()
         Me.TimingGrid = New Aegis.Timing.Grid.TimingGrid()
-        Me.PlanViewControl = New Aegis.TimingViewControl()
         Me.rcp_top_ribbon_bar = New DevComponents.DotNetBar.Ribbon.RibbonClientPanel()
         Me.RibbonPanel1 = New DevComponents.DotNetBar.RibbonPanel()
         Me.rc_calculators = New DevComponents.DotNetBar.RibbonBar()
