@@ -237,6 +237,7 @@ Partial Public Class TimingManager
                 Else
                     ' Declining the discard keeps the form open with its edits intact.
                     e.Cancel = True
+                    PlanViewControl.InteractionObject.SuspendRaisingEvents = False
                     Return
                 End If
             End If
@@ -359,6 +360,7 @@ Partial Public Class TimingManager
         ' Unlike the ribbon button, this opens the form modally.
         Dim timingManagerSettingsForm As TimingManagerSettingsForm = TimingManagerSettingsForm.CreateGridSettingsForm(_global, _settings)
         timingManagerSettingsForm.ShowDialog(Me)
+        timingManagerSettingsForm.Dispose()
     End Sub
 
     Private Sub This_Edit_Timing_Of_Active_Hole_Event_Handler()
