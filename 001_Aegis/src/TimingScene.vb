@@ -255,6 +255,7 @@ Public Class TimingScene
             _interactionObject = value
             If _interactionObject IsNot Nothing Then
                 AddHandler _interactionObject.ActiveRingSetChanged, AddressOf OnActiveStopeChanged
+                If _holeSelectionLayer IsNot Nothing Then _interactionObject.SelectedHoles = _holeSelectionLayer.SelectedHoles
             End If
             If _interactionObject IsNot Nothing Then
                 AddHandler _interactionObject.PrimingPointPropertyChanged, AddressOf PrimingPointPropertyChangedHandler
@@ -320,6 +321,7 @@ Public Class TimingScene
         ' assigned.
         RingsetHolesScreenElement.Ringset = If(InteractionObject.ActiveRingSet IsNot Nothing, InteractionObject.ActiveRingSet, Nothing)
         RingsetScreenElement.Ringset = If(InteractionObject.ActiveRingSet IsNot Nothing, InteractionObject.ActiveRingSet, Nothing)
+        BasicHolesLayer.Blasts = If(InteractionObject.ActiveRingSet?.Scenario IsNot Nothing, InteractionObject.ActiveRingSet.Scenario.Blasts, Nothing)
 
         Setup()
         ' Re-fits the view so that the newly active ring set is framed.
