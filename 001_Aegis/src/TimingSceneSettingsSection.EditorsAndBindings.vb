@@ -200,10 +200,10 @@ Partial Public Class TimingSceneSettingsSection
         If Settings IsNot Nothing Then ts_delays.DataBindings.Add(New Binding("SelectedStyle", Settings.HolesLabelsStyle, "DelayStyle", True, DataSourceUpdateMode.OnPropertyChanged))
 
         chk_uniform.DataBindings.Clear()
-        ' These two bindings have no Settings IsNot Nothing check, unlike every binding above.
-        chk_uniform.DataBindings.Add(New Binding("Checked", Settings.HolePositionSettings, "UniformDrawingEnabled", True, DataSourceUpdateMode.OnPropertyChanged))
+        ' These two bindings have the same Settings IsNot Nothing check as every binding above.
+        If Settings IsNot Nothing Then chk_uniform.DataBindings.Add(New Binding("Checked", Settings.HolePositionSettings, "UniformDrawingEnabled", True, DataSourceUpdateMode.OnPropertyChanged))
         spacing_ratio.DataBindings.Clear()
-        spacing_ratio.DataBindings.Add(New Binding("Ratio", Settings.HolePositionSettings, "DesiredSpacing", True, DataSourceUpdateMode.OnPropertyChanged))
+        If Settings IsNot Nothing Then spacing_ratio.DataBindings.Add(New Binding("Ratio", Settings.HolePositionSettings, "DesiredSpacing", True, DataSourceUpdateMode.OnPropertyChanged))
     End Sub
 
     ''' <summary>
