@@ -256,14 +256,14 @@ Public Class TimingViewControl
         ' In non-metric projects the elevation is shown through the converter and the entry is
         ' converted back before it is stored. The controller always receives the base value.
         Dim converter As New UUBase.Common.Math.Units.LengthConverter(UUBase.Common.Math.Units.Length.Unit.Feet, UUBase.Common.Math.Units.Length.Unit.Inches)
-        If Not Me.GlobalSettings.ActiveProject.Metric Then
+        If Me.GlobalSettings.ActiveProject IsNot Nothing AndAlso Not Me.GlobalSettings.ActiveProject.Metric Then
             value = converter.ConvertFromBase(value)
         End If
 
         Dim input_str As String = calmeZo.UI.Controls.Dialogs.DialogFactory.InputBox(My.Resources.UI_Strings.str_enter_new_elevation, My.Resources.UI_Strings.str_Elevation1, value.ToString, False)
         Dim elevation As Double
         If Not String.IsNullOrEmpty(input_str) AndAlso Double.TryParse(input_str, elevation) Then
-            If Not Me.GlobalSettings.ActiveProject.Metric Then
+            If Me.GlobalSettings.ActiveProject IsNot Nothing AndAlso Not Me.GlobalSettings.ActiveProject.Metric Then
                 elevation = converter.ConvertToBase(elevation)
             End If
 
