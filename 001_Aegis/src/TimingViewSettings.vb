@@ -285,6 +285,7 @@ Public Class TimingViewSettings
         End Get
         Set(value As RingsetHolesDisplaySettings)
             If Object.Equals(value, _HoleDrawingSettings) Then Exit Property
+            If Not _HoleDrawingSettings Is Nothing Then RemoveHandler _HoleDrawingSettings.PropertyChanged, AddressOf HoleDrawingSettingsChange
             _HoleDrawingSettings = value
             ' Changes inside the nested settings are re-raised as a HoleDrawingSettings change on
             ' this object.
@@ -305,6 +306,7 @@ Public Class TimingViewSettings
         End Get
         Set(value As RingsetHoleTimingLabelDisplayStyle)
             If Object.Equals(value, _HolesLabelsStyle) Then Exit Property
+            If Not _HolesLabelsStyle Is Nothing Then RemoveHandler _HolesLabelsStyle.PropertyChanged, AddressOf HolesLabelsStyleChange
             _HolesLabelsStyle = value
             ' Changes inside the nested style are re-raised as a HolesLabelsStyle change on this
             ' object.
@@ -325,9 +327,9 @@ Public Class TimingViewSettings
     End Function
 
     Public Function Clone() As TimingViewSettings
-        ' Nested values are assigned to fields rather than properties, so no events fire and no
-        ' handlers are attached on the copy. The getters on this instance create defaults for any
-        ' that are still Nothing.
+        ' Nested values are assigned to fields rather than properties, so no events fire; the
+        ' change handlers are attached on the copy below. The getters on this instance create
+        ' defaults for any that are still Nothing.
         Dim copy As TimingViewSettings
 
         copy = New TimingViewSettings()
@@ -341,6 +343,10 @@ Public Class TimingViewSettings
         copy._compass_settings = CompassSettings.Clone
         copy._scale_settings = ScaleSettings.Clone
         copy._ring_label_settings = RingLabelSettings.Clone
+
+        AddHandler copy._hole_position_settings.PropertyChanged, AddressOf copy.HolePositionSettingsChange
+        AddHandler copy._HoleDrawingSettings.PropertyChanged, AddressOf copy.HoleDrawingSettingsChange
+        AddHandler copy._HolesLabelsStyle.PropertyChanged, AddressOf copy.HolesLabelsStyleChange
 
         CloneLoadBaseSettings(copy, Me)
 
