@@ -279,7 +279,7 @@ Public Class SmallClearButtonItem : Inherits ButtonItem
         End Set
     End Property
 
-    <System.ComponentModel.DefaultValue(True)>
+    <System.ComponentModel.DefaultValue(False)>
     Public Property UseSuperTooltip As Boolean
         Get
             Return _UseSuperTooltip
