@@ -68,7 +68,8 @@ Module SharedToolFunctions
         Dim DISTANCES As List(Of Double) = GetMeshIntersections(MESHES, TRACE_RAY, PLANE, False).ToList
         Dim INTERSECTION_POINT As Geometry.Point3 = Nothing
         If DISTANCES IsNot Nothing AndAlso DISTANCES.Any Then
-            Dim DISTANCE As Double = DISTANCES.Min
+            Dim AHEAD As List(Of Double) = DISTANCES.Where(Function(D) D >= 0).ToList
+            Dim DISTANCE As Double = If(AHEAD.Any, AHEAD.Min, DISTANCES.Max)
             ' OFFSET steps back along the ray; a hit at coordinate 5 with OFFSET 0.5 gives the
             ' point at coordinate 4.5.
             INTERSECTION_POINT = TRACE_RAY.getPointAt(DISTANCE - OFFSET)
