@@ -120,12 +120,16 @@ Public Class TooltipOverlay
 
                 ' The shadow is drawn first, offset by gap, so the box covers all of it except the
                 ' right and bottom edges.
-                g.FillRectangle(New SolidBrush(Color.FromArgb(50, Color.Black)), rectF.Location.X + gap, rectF.Location.Y + gap, rectF.Width, rectF.Height)
+                Using shadowBrush As New SolidBrush(Color.FromArgb(50, Color.Black))
+                    g.FillRectangle(shadowBrush, rectF.Location.X + gap, rectF.Location.Y + gap, rectF.Width, rectF.Height)
+                End Using
                 g.FillRectangle(mRectBrush, rectF)
                 g.DrawSafeRectangle(Pens.Black, rectF)
 
                 TextRenderer.DrawText(g, Title, boldFont, New Point(CInt(rectF.Location.X + margin), CInt(rectF.Location.Y + margin)), Color.Black, Color.Transparent)
                 TextRenderer.DrawText(g, TooltipTxt, regularFont, New Point(CInt(rectF.Location.X + margin), CInt(rectF.Location.Y + margin) + type_size.Height), Color.Black, Color.Transparent)
+                mRectBrush.Dispose()
+                boldFont.Dispose()
                 ' Once drawn, StartTimer no longer restarts the timer until the tooltip is hidden
                 ' or the hot object changes.
                 ShowHotObjectTooltip = True
@@ -156,6 +160,7 @@ Public Class TooltipOverlay
 
     Private Sub MoveTimer_Tick(sender As Object, e As EventArgs)
 
+        ScreenMovementTimer.Stop()
         If Control IsNot Nothing Then
             ' Pending is set only if a hot object still exists when the timer fires; the
             ' invalidation triggers Draw.
