@@ -133,7 +133,7 @@ Public Class PointAssetGroupNode
         For Each child In MyBase.Children
             If TypeOf child Is PointAssetNode Then l.Add(DirectCast(child, PointAssetNode).Point)
 
-            If TypeOf child Is PlaneGroupNode Then
+            If TypeOf child Is PointAssetGroupNode Then
                 l.AddRange(DirectCast(child, PointAssetGroupNode).GetPoints)
             End If
         Next
