@@ -188,7 +188,7 @@ Namespace UI
         Public Sub ResetName()
             ' Replaces the name with the bare ring name, without prefix, stope, suffix or
             ' extension.
-            _name = Ring.Name
+            Name = Ring.Name
         End Sub
 
 #End Region
