@@ -138,10 +138,10 @@ Public Class IREDESQualityReportOutput
         Me.IncludeTransformationMatrixCheckBox.Checked = Me.TransformCoordinates
 
         ' Replaces the prefix passed to the constructor. When FilePrefix was never set, the box
-        ' ends up empty.
-        Me.PrefixTextBox.Text = Me.FilePrefix
+        ' keeps that prefix.
+        If Me.FilePrefix IsNot Nothing Then Me.PrefixTextBox.Text = Me.FilePrefix
 
-        Me.SuffixTextBox.Text = Me.FileSuffix
+        If Me.FileSuffix IsNot Nothing Then Me.SuffixTextBox.Text = Me.FileSuffix
 
         SetOKEnabledState()
 
@@ -493,6 +493,8 @@ Public Class IREDESQualityReportOutput
             ' Rings ticked later take the convention currently chosen, because the radio button
             ' handlers only update records already in the list.
             fileNameRecord.Ring.TransformationType = Ring_CSType
+            fileNameRecord.Ring.UseReferenceLineIntersectionAsTransformationOrigin = Me.ReferenceLineOriginRadioButton.Checked
+            fileNameRecord.Ring.UseAlternateTransformationOrigin = Not Me.ReferenceLineOriginRadioButton.Checked
 
             If (parentNode.Checked) Then
                 'add the record if it doesn't exist

@@ -329,6 +329,23 @@ Namespace Aegis.ImportExport
                 End Sub)
         End Sub
 
+        ''' <summary>
+        ''' The IREDES quality report window: a ring ticked after the reference line is picked as the transformation
+        ''' origin takes that origin.
+        ''' </summary>
+        <Fact>
+        Public Sub QualityReportRingTickedAfterTheOriginIsPickedTakesIt()
+            Dim ring As New Global.IREDES.Core.Ring("R1", New Vector3(0, 1, 0), New Point3(0, 0, 0))
+            Dim stope As New Global.IREDES.Core.Stope("Stope 1")
+            stope.Rings.Add(ring)
+            Using form As New Global.Aegis.UI.IREDESQualityReportOutput(New List(Of Global.IREDES.Core.Stope) From {stope}, Color.White, Color.Gray)
+                form.Show()
+                form.Controls.Find("ReferenceLineOriginRadioButton", True).OfType(Of RadioButton)().Single().Checked = True
+                CType(form.Controls.Find("RingTreeView", True).Single(), TreeView).Nodes(0).Nodes(0).Checked = True
+                Assert.True(ring.UseReferenceLineIntersectionAsTransformationOrigin)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
