@@ -23,7 +23,7 @@ Public Class UnitChargeFigure
 #Region " Instance Properties "
     Public ReadOnly Property Playing As Boolean
         Get
-            Return Timer1.Enabled
+            Return Timer1 IsNot Nothing AndAlso Timer1.Enabled
         End Get
     End Property
 #End Region
@@ -151,7 +151,7 @@ Public Class UnitChargeFigure
             OnPropertyChanged(PI_DISPLAY_TRAILING_ZEROS)
         End Set
     End Property
-        Public Const PI_DISPLAY_TRAILING_ZEROS As String = "DecimalDigits"
+        Public Const PI_DISPLAY_TRAILING_ZEROS As String = "DisplayTrailingZeros"
     Private _displayTrailingZeros As Boolean
 
 
@@ -387,7 +387,9 @@ Public Class UnitChargeFigure
             ' example, 96 gives 204 and 100 gives 0. AnimationTime must stay between 95 and 100
             ' here so the alpha stays within the 0–255 range that Color.FromArgb accepts.
             Dim tmp As Integer = Convert.ToInt32((100 - AnimationTime) / (100 - fadeStartTime) * 255)
-            g.FillRectangle(New SolidBrush(Color.FromArgb(tmp, Color.White)), New Rectangle(locationPoint, (New Size(Me.Width, Me.Height))))
+            Using overlayBrush As SolidBrush = New SolidBrush(Color.FromArgb(tmp, Color.White))
+                g.FillRectangle(overlayBrush, New Rectangle(locationPoint, (New Size(Me.Width, Me.Height))))
+            End Using
         End If
 
         ' Labels and vectors drawn after the overlay are never faded. Only the band and the
@@ -405,6 +407,15 @@ Public Class UnitChargeFigure
         g.DrawSafeLine(vodPen, locationPoint, animatedVodPoint)
         GDIHelper.AddArrowCap(g, vodPen.Color, locationPoint, animatedVodPoint, 6, 1, False)
         g.DrawSafeLine(pwavePen, animatedPwavePoint, animatedVodPoint)
+        drawingBrush.Dispose()
+        fadeBrush.Dispose()
+        pwavePen.Dispose()
+        vodPen.Dispose()
+        vodFacePen.Dispose()
+        chargePen.Dispose()
+        burdenPen.Dispose()
+        burdenCapPen.Dispose()
+        hundredPercentArrowPen.Dispose()
     End Sub
 
     Private Sub DrawClearanceIndicator(ByVal g As Graphics, ByVal location As Point, ByVal chargeHeight As Integer, ByVal indicatorWidth As Integer, ByVal burdenHeight As Integer, ByVal label As String, ByVal drawLabel As Boolean)
@@ -428,6 +439,8 @@ Public Class UnitChargeFigure
             g.FillEllipse(bodyBrush, New Rectangle(location.X, location.Y + cylinderHeight - ellipseHeight \ 2, cylinderWidth, ellipseHeight))
             g.FillRectangle(bodyBrush, New Rectangle(location.X, location.Y, cylinderWidth, cylinderHeight))
             g.FillEllipse(topBrush, New Rectangle(location.X, location.Y - ellipseHeight \ 2, cylinderWidth, ellipseHeight))
+            bodyBrush.Dispose()
+            topBrush.Dispose()
             Exit Sub
         End If
         ' The faded cylinder is solid for its top three quarters and then grades to white. A
@@ -441,6 +454,9 @@ Public Class UnitChargeFigure
         g.FillRectangle(fadeBrush, New Rectangle(location.X, fadeStartPoint.Y, cylinderWidth, fadeEndPoint.Y - fadeStartPoint.Y - ellipseHeight \ 2))
         g.FillEllipse(bodyBrush, New Rectangle(location.X, location.Y + cylinderHeight * 3 \ 4 - ellipseHeight \ 2, cylinderWidth, ellipseHeight))
         g.FillEllipse(fadeBrush, New Rectangle(location.X, fadeEndPoint.Y - ellipseHeight - 1, cylinderWidth, ellipseHeight))
+        bodyBrush.Dispose()
+        topBrush.Dispose()
+        fadeBrush.Dispose()
     End Sub
 
     Private Sub DrawFigureDepletedExplosive(ByVal g As Graphics)
@@ -462,6 +478,9 @@ Public Class UnitChargeFigure
         g.DrawSafeLine(vodPen, locationPoint, pwaveEndPoint)
         g.DrawSafeLine(vodPen, locationPoint, vodEndPoint)
         g.DrawSafeLine(pwavePen, pwaveEndPoint, vodEndPoint)
+        pwavePen.Dispose()
+        vodPen.Dispose()
+        depletedPen.Dispose()
     End Sub
 
     ''' <summary>
