@@ -173,12 +173,16 @@ Public Class UnitChargeLengthController
         _selectedRock = Nothing
         _burden = Double.NaN
         _comments = String.Empty
+        LoadedExplosive = LoadedExplosiveFactory.ConstructLoadedExplosive(_selectedExplosive, _holeDiameter)
+        ExplosiveProperties.Update(_selectedExplosive)
+        SelectedRockProperties.Update(_selectedRock)
 
         UpdateCalculations()
 
         OnPropertyChanged(PI_BURDEN)
         OnPropertyChanged(PI_HOLE_DIAMETER)
         OnPropertyChanged(PI_COMMENTS)
+        OnPropertyChanged(PI_SELECTED_EXPLOSIVE)
     End Sub
 
     Public Overrides Sub UpdateCalculations()
