@@ -92,7 +92,7 @@ Partial Public Class UnitSelectorColumnGrid
         ' shown.
         e.FilterPopup.GripSize = New System.Drawing.Size(14, 30)
 
-        If e.GridColumn.EditorType = GetType(ColumnDouble) Then
+        If TypeOf e.GridColumn Is ColumnDouble Then
             Dim col = CType(e.GridColumn, ColumnDouble)
             If col.UnitConverter IsNot Nothing Then
                 Dim sel As AbstractUnitSelectorControl = Nothing
@@ -187,6 +187,10 @@ Partial Public Class UnitSelectorColumnGrid
             Me.ColSingle.UnitConverter = New WeightConverter(Me.ColSingle.UnitConverter.BaseIndex, eventArg.UnitIndex)
         Case GetType(WeightEnergyConverter)
             Me.ColSingle.UnitConverter = New WeightEnergyConverter(Me.ColSingle.UnitConverter.BaseIndex, eventArg.UnitIndex)
+        Case GetType(HyperbolicEnergyFactorByMassConverter)
+            Me.ColSingle.UnitConverter = New HyperbolicEnergyFactorByMassConverter(Me.ColSingle.UnitConverter.BaseIndex, eventArg.UnitIndex)
+        Case GetType(HyperbolicPowderFactorByVolumeConverter)
+            Me.ColSingle.UnitConverter = New HyperbolicPowderFactorByVolumeConverter(Me.ColSingle.UnitConverter.BaseIndex, eventArg.UnitIndex)
         Case GetType(AngleConventionConverter)
             Me.ColSingle.UnitConverter = New AngleConventionConverter(Me.ColSingle.UnitConverter.BaseIndex, eventArg.UnitIndex)
         Case GetType(TimeConverter)
