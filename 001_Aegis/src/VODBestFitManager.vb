@@ -19,17 +19,20 @@ Public Class VODBestFitManager
 
     Public Function CalculateBestFitVOD(diameter As Double, explosive As Explosive) As Double
         ' Critical diameter and density come from the explosive, not from the fitted list.
-        Return UUBase.Common.Core.Calculations.ExplosiveCalculations.CalculateVODUnclamped(diameter, explosive.CriticalDiameter, explosive.LoadedDensity, _bestFitParameters(0), _bestFitParameters(1), _bestFitParameters(2), _bestFitParameters(3), _bestFitParameters(4), _bestFitParameters(5))
+        Return UUBase.Common.Core.Calculations.ExplosiveCalculations.CalculateVODUnclamped(diameter, explosive.CriticalDiameter, explosive.LoadedDensity, BestFitParameters(0), BestFitParameters(1), BestFitParameters(2), BestFitParameters(3), BestFitParameters(4), BestFitParameters(5))
     End Function
 
     Public Sub ApplyBestFit(ByRef vodParameters As VODParameters)
         ' While this flag is set, UpdateBestFit returns at once, so writing the fitted values does
         ' not start another fit.
         _gettingBestFitValues = True
-        ' Only the six fitted curve terms are written. Indices 6 and 7 hold critical diameter and
-        ' loaded density, which are not fitted.
-        vodParameters.SetCurveValues(My.Resources.UI_Strings.str_Custom, _bestFitParameters(0), _bestFitParameters(1), _bestFitParameters(2), _bestFitParameters(3), _bestFitParameters(4), _bestFitParameters(5))
-        _gettingBestFitValues = False
+        Try
+            ' Only the six fitted curve terms are written. Indices 6 and 7 hold critical diameter and
+            ' loaded density, which are not fitted.
+            vodParameters.SetCurveValues(My.Resources.UI_Strings.str_Custom, BestFitParameters(0), BestFitParameters(1), BestFitParameters(2), BestFitParameters(3), BestFitParameters(4), BestFitParameters(5))
+        Finally
+            _gettingBestFitValues = False
+        End Try
     End Sub
 
     Public Sub UpdateBestFit(explosive As Explosive)
