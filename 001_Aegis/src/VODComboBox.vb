@@ -64,8 +64,8 @@ Partial Public Class VODComboBox
         Set(value As VODParameters)
             If value Is Nothing Then
             Else
-                For Each item As RockListItemObject In Me.Items
-                    Dim oRock = item.Rock
+                For Each item As VODListItemObject In Me.Items
+                    Dim oRock = item.VODParameter
                     If (oRock IsNot Nothing) Then
 
                         If oRock.Equals(value) Then
@@ -161,7 +161,8 @@ Partial Public Class VODComboBox
         Dim bUpdatePossible As Boolean = True
         ' The list is kept only if its head already holds the wanted items, by reference and in
         ' the same order.
-        If (newitemsource.Count > _ItemList.Count) Then
+        If (newitemsource.Count > _ItemList.Count) OrElse
+           (newitemsource.Count = 0 AndAlso _ItemList.Contains(_SeparatorItem)) Then
             bUpdatePossible = False
         Else
             For i = 0 To newitemsource.Count - 1
