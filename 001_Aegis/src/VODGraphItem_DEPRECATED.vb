@@ -24,6 +24,7 @@ Public Class VODGraphItem_DEPRECATED
       Throw New Exception("Invalid file version.")
     End If
     _vodPlotStyle = readPlotStyle(br)
+    setupPlotStyleHandler()
   End Sub
 
   Public Overrides Sub writeToStream(outputStream As IO.Stream, saveAsReleaseVersion As calmeZo.Aegis.Base.Version)
