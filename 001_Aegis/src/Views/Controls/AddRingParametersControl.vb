@@ -145,9 +145,10 @@ Public Class AddRingParametersControl
 #End Region
 
     Private Sub handleAzimuthTypeComboboxSelectedValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles azimuthTypeCombobox.SelectedIndexChanged
-        azimuthPanel.Visible = DirectCast(azimuthTypeCombobox.SelectedEnumValue, AzimuthType) = AzimuthType.CustomAzimuth
-        ' Perpendicular placement is exactly the case where the custom azimuth panel is hidden.
-        StopeLayoutParameters.PlaceRingsPerpendicular = Not azimuthPanel.Visible
+        Dim customAzimuth As Boolean = DirectCast(azimuthTypeCombobox.SelectedEnumValue, AzimuthType) = AzimuthType.CustomAzimuth
+        azimuthPanel.Visible = customAzimuth
+        ' Perpendicular placement is exactly the case where custom azimuth is not selected.
+        StopeLayoutParameters.PlaceRingsPerpendicular = Not customAzimuth
     End Sub
     Private Sub handleStopeLayoutParametersDrillRigPropertyChanged()
         If StopeLayoutParameters.DrillRig IsNot Nothing Then
@@ -202,12 +203,14 @@ Public Class AddRingParametersControl
         End Select
     End Sub
     Private Sub updateStartDumpFromControl(ByVal sender As Object, ByVal e As EventArgs)
-        ' The drill rig must already have set AngularConvention to an AngularConverter, since the
-        ' designer leaves it as Nothing.
+        ' No conversion is done until the drill rig has set AngularConvention to an
+        ' AngularConverter, since the designer leaves it as Nothing.
+        If startDumpTextbox.AngularConvention Is Nothing Then Return
         Dim startDump As Double = DirectCast(startDumpTextbox.AngularConvention, AngularConverter).ConvertRotationRadianToDumpRadian(startDumpTextbox.Value)
         StopeLayoutParameters.StartDump = startDump
     End Sub
     Private Sub updateEndDumpFromControl(ByVal sender As Object, ByVal e As EventArgs)
+        If endDumpTextbox.AngularConvention Is Nothing Then Return
         Dim endDump As Double = DirectCast(endDumpTextbox.AngularConvention, AngularConverter).ConvertRotationRadianToDumpRadian(endDumpTextbox.Value)
         StopeLayoutParameters.EndDump = endDump
     End Sub
