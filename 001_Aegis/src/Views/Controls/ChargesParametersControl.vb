@@ -161,6 +161,7 @@ Partial Public Class ChargesParametersControl
 
     Public Const EXPLOSIVE_PROPERTY_IDENTIFIER As String = "Explosive"
     Private _explosive As UUBase.Common.Core.Explosive
+    Private _explosivesPlaceholderLoaded As Boolean
     ''' <summary>
     ''' A read/write property for the explosive
     ''' </summary>
@@ -180,6 +181,7 @@ Partial Public Class ChargesParametersControl
                             New UUBase.Common.Core.Explosive With {.Name = _explosive.ID.Replace("ExplosiveProperty", "")}}
                         Me.explosivesCombobox.Initialize(explosives, Me.DisplayBaseUnits)
                         explosivesCombobox.SelectedItem = explosives.First
+                        _explosivesPlaceholderLoaded = True
                     Else
                         EnsureExplosiveinItems()
                     End If
@@ -295,7 +297,8 @@ Partial Public Class ChargesParametersControl
     Private Sub EnsureExplosiveinItems()
         ' Fills the combobox once from the provider. The provider must be a PersistableRepository,
         ' or DirectCast throws.
-        If Not explosivesCombobox.Explosives.Any AndAlso _explosiveProvider IsNot Nothing Then
+        If (Not explosivesCombobox.Explosives.Any OrElse _explosivesPlaceholderLoaded) AndAlso _explosiveProvider IsNot Nothing Then
+            _explosivesPlaceholderLoaded = False
             Me.explosivesCombobox.Initialize(DirectCast(_explosiveProvider, PersistableRepository(Of UUBase.Common.Core.Explosive)).Items, Me.DisplayBaseUnits)
         End If
         If _explosive Is Nothing Then Exit Sub
