@@ -422,8 +422,8 @@ Public Class HolesParametersControl
         Me.DrillingParameters.UseOffsetLine = selectedOffsetType = OffsetType.OffsetLine
 
         ' This writes to the rig object rather than the parameters, so anything else holding the
-        ' same DrillRig sees the change. Drill must be set.
-        Me.Drill.UseFixedPivots = selectedOffsetType = OffsetType.FixedPivots
+        ' same DrillRig sees the change. Without a rig nothing is written.
+        If (Me.Drill IsNot Nothing) Then Me.Drill.UseFixedPivots = selectedOffsetType = OffsetType.FixedPivots
 
         ' Rings regenerate only when the control is hosted on a CreateRingSet5 form. On any other
         ' host the flags change without regeneration.
