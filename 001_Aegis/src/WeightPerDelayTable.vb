@@ -217,9 +217,9 @@ Public Class WeightPerDelayTable
                                     If detonationTimes.Count > 0 Then
                                         minDelay = detonationTimes.Min
 
-                                        ' A charge joins the row whose single time equals its
-                                        ' earliest delay.
-                                        If minDelay = detTimeGroup.Min Then
+                                        ' A charge joins the row whose single time matches its
+                                        ' earliest delay under the comparer that built the groups.
+                                        If New DoubleListEqualityComparer().Equals(New List(Of Double)({minDelay}), detTimeGroup) Then
                                             charges.Add(holeCharge)
                                         End If
                                     End If
