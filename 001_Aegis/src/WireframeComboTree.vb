@@ -79,6 +79,8 @@ Public Class WireframeComboTree
                 Dim nd = Nodes.Cast(Of Node).FirstOrDefault(Function(n As Node) (TypeOf n Is PolylineNode AndAlso DirectCast(n, PolylineNode).Path Is value))
                 If nd IsNot Nothing Then
                     MyBase.SelectedNode = nd
+                ElseIf value Is Nothing Then
+                    MyBase.SelectedNode = Nothing
                 End If
             End If
         End Set
