@@ -131,6 +131,8 @@ Public Class WireframeInputProgress
         ' then detach from the wrong one.
         RemoveHandler importEnumerator.Current.ProgressChanged, AddressOf importEnumerator_ProgressChanged
         RemoveHandler importEnumerator.Current.RunWorkerCompleted, AddressOf importEnumerator_RunWorkerCompleted
+        ' A closed dialog or a cancelled import collects nothing and starts no further importers.
+        If e.Cancelled OrElse IsDisposed OrElse Not Visible Then Exit Sub
         ' We've finished an import. Now, collect its meshes and go on.
         PaintIt()
 
