@@ -41,22 +41,25 @@ Public Class WorkbookInfoController
     End Property
 
     ''' <summary>
-    ''' Needs a workbook with a file header; unlike FullPath there is no fallback. Times are
+    ''' Without a workbook file header these return an empty string. Times are
     ''' converted to local time and formatted with the current culture.
     ''' </summary>
     Public ReadOnly Property Created As String
         Get
+            If _workbook Is Nothing OrElse _workbook.CurrentWorkbookFileHeader Is Nothing Then Return String.Empty
             Return _workbook.CurrentWorkbookFileHeader.CreatedDate.ToLocalTime().ToString()
         End Get
     End Property
 
     Public ReadOnly Property Modified As String
         Get
+            If _workbook Is Nothing OrElse _workbook.CurrentWorkbookFileHeader Is Nothing Then Return String.Empty
             Return _workbook.CurrentWorkbookFileHeader.LastModified.ToLocalTime().ToString()
         End Get
     End Property
     Public ReadOnly Property CreatedBy As String
         Get
+            If _workbook Is Nothing OrElse _workbook.CurrentWorkbookFileHeader Is Nothing Then Return String.Empty
             Return _workbook.CurrentWorkbookFileHeader.Owner
         End Get
     End Property
