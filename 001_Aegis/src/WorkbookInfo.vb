@@ -8,6 +8,7 @@ Public Class WorkbookInfo
 
     Private _workbook As BreakWorkbook
     Private controller As WorkbookInfoController
+    Private _fileLocationMenu As ContextMenuStrip
 
 
 #Region "Event Handlers"
@@ -76,7 +77,9 @@ Public Class WorkbookInfo
         If e.Button = MouseButtons.Right Then
             ' A fresh menu is built on each right click and shares the copy handler with the
             ' button.
+            If _fileLocationMenu IsNot Nothing Then _fileLocationMenu.Dispose()
             Dim cm As New ContextMenuStrip
+            _fileLocationMenu = cm
             Dim item As ToolStripItem = cm.Items.Add(My.Resources.UI_Strings.str_Copy_Path)
             item.Tag = 1
             AddHandler item.Click, AddressOf CopyFilePath
