@@ -38,6 +38,10 @@ Public Class WorkflowResultsGrid
             ' A reference check, so assigning the same controller again does not rebuild rows or
             ' add handlers again.
             If value IsNot _workflow Then
+                If _workflow IsNot Nothing Then
+                    RemoveHandler _workflow.ReflectionController.PropertyChanged, AddressOf ReflectionController_PropertyChanged
+                    RemoveHandler _workflow.BreakStepController.PropertyChanged, AddressOf BreakStepController_PropertyChanged
+                End If
                 _workflow = value
                 ' Rows are built from the new workflow before its change events are hooked.
                 ' Assigning Nothing leaves an empty grid.
