@@ -245,13 +245,16 @@ Public Class WorldGridOverlay
         Dim normal As VectorF = dir.Perp()
         ' Maps text x onto dir and text y onto its normal, with the origin at linear_point. It is
         ' composed with the existing transform.
-        g.MultiplyTransform(New Drawing2D.Matrix(dir.X, dir.Y, normal.X, normal.Y, linear_point.X, linear_point.Y))
+        Using rotation As New Drawing2D.Matrix(dir.X, dir.Y, normal.X, normal.Y, linear_point.X, linear_point.Y)
+            g.MultiplyTransform(rotation)
+        End Using
 
         Using brush As New SolidBrush(style.TextColor)
             g.DrawString(text, style.TextFont, brush, screen_point.X, screen_point.Y)
         End Using
 
         g.Transform = gt
+        gt.Dispose()
 
     End Sub
 End Class
