@@ -211,6 +211,11 @@ Friend NotInheritable Class Main
 
                         Try
                             newRepository.Load()
+
+                            newRepository.DrillRigs.NonPersistableItems.ClearItems()
+                            newRepository.Explosives.NonPersistableItems.ClearItems()
+                            newRepository.Primers.NonPersistableItems.ClearItems()
+                            newRepository.Detonators.NonPersistableItems.ClearItems()
                         Catch loadEx As Exception
                             MessageBox.Show(_mainForm,
                                 Global.Aegis.My.Resources.UI_Strings.str_Access_to_the_selected_folder,
