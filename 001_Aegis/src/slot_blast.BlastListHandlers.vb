@@ -271,17 +271,17 @@ Partial Public Class slot_blast
             isoPercentage = 1.0
         End If
 
-        ' The total starts from the search volume (0 if it can't be parsed). It then adds each
+        ' The total starts from the search volume (0 if it can't be parsed). It then subtracts each
         ' meshed blast's absolute break volume times the factor. Example: search volume 1000,
-        ' factor 0.8 and break volumes -50 and 30 give 1000 + 40 + 24 = 1064.
+        ' factor 0.8 and break volumes -50 and 30 give 1000 - 40 - 24 = 936.
         Dim remaingRockVolume As Double
         remaingRockVolume = isoDistance.Value
         For Each scenarioBlast As Blast In _global.ActiveProject.ActiveScenario.Blasts
-            ' Blasts without a break mesh add nothing to the total and are skipped silently.
+            ' Blasts without a break mesh take nothing from the total and are skipped silently.
             If scenarioBlast.BreakMesh Is Nothing Then
                 'err no mesh
             Else
-                remaingRockVolume = remaingRockVolume + Math.Abs(scenarioBlast.BreakMesh.Volume) * isoPercentage.Value
+                remaingRockVolume = remaingRockVolume - Math.Abs(scenarioBlast.BreakMesh.Volume) * isoPercentage.Value
             End If
         Next
 
