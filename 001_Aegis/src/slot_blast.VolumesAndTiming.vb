@@ -174,7 +174,7 @@ Partial Public Class slot_blast
 
         ' Abs takes the magnitude of the mesh volume, so a negative signed volume still gives a
         ' positive charge volume.
-        Return Math.Abs(getWireframeMesh(nls, d, n, cr).Volume) * c
+        Return Math.Abs(getWireframeMesh(nls, d, r, cr).Volume) * c
     End Function
 
 #End Region
