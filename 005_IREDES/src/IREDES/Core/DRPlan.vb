@@ -198,11 +198,11 @@ Namespace IREDES.Core
         Public Overrides Function GetDocument() As System.Xml.Linq.XDocument
             ' Without a ring there is nothing to export, so no document is built.
             If Me.Ring Is Nothing Then Return Nothing
-            Dim holes As List(Of Hole) = getHoles()
+            Dim holes As List(Of Hole) = If(getHoles(), New List(Of Hole))
 
             Dim tunnels = New List(Of Line)
             If Me.IncludeTunnelOutline Then
-                tunnels = Me.getTunnelOutlines
+                tunnels = If(Me.getTunnelOutlines, New List(Of Line))
             End If
 
             Dim TM = TransformationMatrix
