@@ -123,7 +123,7 @@ Public Class DRTunLine
         ' This writes one Ring per entry in Stope.Rings, in enumeration order. If there are no
         ' rings, no Ring elements are written, but the header and trailer are still there. Every
         ' ring gets the same contour name and side values; only the origin changes.
-        root.Add(My.InternalXmlHelper.RemoveNamespaceAttributes(prefixes, namespaces, namespaceAttributes, From r In Stope.Rings
+        ringCollection.Add(My.InternalXmlHelper.RemoveNamespaceAttributes(prefixes, namespaces, namespaceAttributes, From r In Stope.Rings
                                                                                                           Select MakeRingElement(r.Origin.x, r.Origin.y, r.Origin.z,
                                                                                                                  TunnelContourName, TunnelContourLeftWidth, TunnelContourRightWidth,
                                                                                                                  round_to_three)))
