@@ -24,7 +24,7 @@ Namespace IREDES.Core
         Dim newHoles As New Holes
 
         For Each item As Hole In Me
-            newHoles.Add(New Hole(item.HoleID, item.Name, item.Collar + changeCollar, item.Toe + changeToe, item.Diameter, item.Surveyed, item.Pivot + changeCollar))
+            newHoles.Add(New Hole(item.HoleID, item.Name, item.Collar + changeCollar, item.Toe + changeToe, item.Diameter, item.Surveyed, If(item.Pivot Is Nothing, Nothing, item.Pivot + changeCollar)))
         Next
 
         Return newHoles
