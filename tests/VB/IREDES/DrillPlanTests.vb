@@ -107,6 +107,30 @@ Namespace IREDES
         End Sub
 
         <Fact>
+        Public Sub FlatRingIsMovedToTheDrillFrame()
+            ' A ring with a vertical normal: X = east, Y = up, Z = south, so p maps to (x, z - 5, -y).
+            Dim origin As New Point3(0, 0, 5)
+            Dim ring As New Ring("F1", New Plane3(origin, New Vector3(0, 0, 1)), origin) With {
+                .TransformationType = Ring.Transformation.XYR
+            }
+            ring.Holes.Add(New Hole(1, "H1", New Point3(2, 3, 5), New Point3(4, 7, 5), 0.089, False, Nothing))
+
+            Dim doc = DRPlanFactory.GetDRPLan(DRPlanFactory.DRPPLanVersion.One, ring, True, New Drill("Maker", "Rig 2"), "",
+                                              ring.GetHandedness(), False)
+
+            Dim hole = doc.Root.Element(Ns + "PlanHoles").Element(Ns + "Hole")
+            Near(New Point3(2, 0, -3), Positions(hole.Element(Ns + "StartPoint")))
+            Near(New Point3(4, 0, -7), Positions(hole.Element(Ns + "EndPoint")))
+        End Sub
+
+        <Fact>
+        Public Sub ZminusXRingIsLeftHanded()
+            Dim ring = EastFacingRing()
+            ring.TransformationType = Ring.Transformation.ZminusX
+            Assert.Equal(IREDES_Base.CoordinateSystemConvention.LHS, ring.GetHandedness())
+        End Sub
+
+        <Fact>
         Public Sub QualityReportHoldsTheHolesInTheRingFrameWithItsChecksum()
             Dim ring = EastFacingRing(New Hole(1, "H1", New Point3(12, 3, 4), New Point3(11, 5, 16), 0.089, False, Nothing),
                                       New Hole(2, "H2", New Point3(10, -3, 4), New Point3(10, -6, 15), 0.089, False, Nothing))

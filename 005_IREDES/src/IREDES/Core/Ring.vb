@@ -111,7 +111,7 @@ Namespace IREDES.Core
 
         Public Overrides Function GetHashCode() As Integer
             ' Combines the same three members that Equals compares.
-            Dim hash = Name.GetHashCode() Xor Origin.GetHashCode() Xor RingPlane.GetHashCode()
+            Dim hash = Name.GetHashCode() Xor RingPlane.GetHashCode()
             If Origin IsNot Nothing Then
                 hash = hash Xor Origin.GetHashCode()
             End If
@@ -175,8 +175,9 @@ Namespace IREDES.Core
             planeNormal = -1 * RingPlane.normal
             ' Reads the cached basis, so CalculateOrthoNormalBasisVectors must have run first.
             basisVector = OrthoNormalBasisVectors.XAxis
-            ' For a horizontal ring plane this projection has zero length.
-            baseVector = New Vector3(planeNormal.x, planeNormal.y, 0).norm
+            ' Up cross the in-plane horizontal axis gives the horizontal part of the reversed
+            ' normal, and stays defined for a horizontal ring plane.
+            baseVector = Vector3.cross(New Vector3(0, 0, 1), basisVector).norm
             vector = New Vector3(0, 0, 1)
 
             Select Case transformationType
@@ -345,8 +346,8 @@ Namespace IREDES.Core
         End Function
 
         ''' <summary>
-        ''' Relies on enum order: values 0 to 5 are the R types and 6 to 11 the L types. Any other
-        ''' value, ZminusX included, reports RHS.
+        ''' Relies on enum order: values 0 to 5 are the R types and 6 to 11 the L types. ZminusX
+        ''' (12) reports LHS. Any other value reports RHS.
         ''' </summary>
         Public Function GetHandedness() As CoordinateSystemConvention
             Dim transformType = TransformationType
@@ -358,7 +359,7 @@ Namespace IREDES.Core
             Select Case transformationAsNumber
                 Case 0 To 5 'xyr, xzr, yxr, yzr, zxr, zyr
                     handedness = CoordinateSystemConvention.RHS
-                Case 6 To 11 'xyl, xzl, yxl, yzl, zxl, zyl
+                Case 6 To 12 'xyl, xzl, yxl, yzl, zxl, zyl, zminusx
                     handedness = CoordinateSystemConvention.LHS
                 Case Else
                     handedness = CoordinateSystemConvention.RHS
