@@ -922,9 +922,9 @@ Namespace ProjectTree
                 .Image = ResourceImages.rename_16x16.GetMenuImage(Not ReadOnlyMode)
             End With
 
-            ' A node that allows renaming gets an enabled item even in read-only mode; otherwise
-            ' the read-only setting stands.
-            If DirectCast(parentNode, NodeClass.IRenameable).AllowRename Then
+            ' A node that allows renaming gets an enabled item unless the tree is read-only;
+            ' otherwise the read-only setting stands.
+            If DirectCast(parentNode, NodeClass.IRenameable).AllowRename AndAlso Not ReadOnlyMode Then
                 renameButton.Enabled = True
             End If
 
