@@ -149,7 +149,7 @@ Namespace ProjectTree.NodeClass
         ''' </summary>
         Public Overridable Sub remove(ByVal node As AbstractProjectTreeNode)
             node._parent = Nothing
-            node._rootProject = Nothing
+            node.setRootProjectForRecursiveSearch(Nothing)
             _children.Remove(node)
             Me.Update()
         End Sub
@@ -160,7 +160,7 @@ Namespace ProjectTree.NodeClass
         Public Overridable Sub clearChildren()
             For Each node As AbstractProjectTreeNode In _children
                 node._parent = Nothing
-                node._rootProject = Nothing
+                node.setRootProjectForRecursiveSearch(Nothing)
             Next
             _children.Clear()
             Me.Update()
