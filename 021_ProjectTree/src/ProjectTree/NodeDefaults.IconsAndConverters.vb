@@ -50,6 +50,7 @@ Public Class NodeDefaults
         g = Graphics.FromImage(dest)
         g.DrawImage(srcImage, New Rectangle(0, 0, dest.Width, dest.Height), 0, 0, srcImage.Width, srcImage.Height, GraphicsUnit.Pixel, imgAttribute)
         g.Dispose()
+        imgAttribute.Dispose()
         Return dest
     End Function
 
@@ -107,6 +108,7 @@ Public Class NodeDefaults
         Dim g As Graphics
         g = Graphics.FromImage(stampedImage)
         g.DrawImage(overlayImage, 0, 0, stampedImage.Width, stampedImage.Height)
+        g.Dispose()
         Return stampedImage
     End Function
 
@@ -119,6 +121,8 @@ Public Class NodeDefaults
             ' PropertyChanged.
             If _icon IsNot Value Then
                 _icon = Value
+                _iconCache = Nothing
+                _grayedOutIconCache = Nothing
                 OnPropertyChanged(ICON_PROPERTY_IDENTIFIER)
             End If
         End Set
@@ -221,6 +225,9 @@ Public Class ContainerNodeDefaults
         Set(ByVal Value As Image)
             If _openIcon IsNot Value Then
                 _openIcon = Value
+                _openIconCache = Nothing
+                _grayedOutOpenIconCache = Nothing
+                _grayedOpenIcon = Nothing
                 ' The name must match the property name, since no constant exists for it.
                 OnPropertyChanged("OpenIcon")
             End If
