@@ -778,6 +778,10 @@ Public Class ProjectTreeControl
         Dim rows As List(Of ProjectTreeRow)
         Dim root_node As ProjectTreeRow
 
+        If Me._projectTree Is Nothing Then
+            Return
+        End If
+
         ' Create the new nodes and add them to the root
         Tree.IgnoreSelectionChange = True
         Tree.SelectedNodes.Clear()
