@@ -10,7 +10,9 @@ Friend Class ColorPickerEditor
       ' Zero alpha is transparent, so a blank bitmap of the same size replaces the image before
       ' base painting.
       If col.A = 0 Then
-         Me.Image = New Bitmap(Me.Image.Width, Me.Image.Height, e.Graphics)
+         Dim oldImage As Image = Me.Image
+         Me.Image = New Bitmap(oldImage.Width, oldImage.Height, e.Graphics)
+         oldImage.Dispose()
       End If
 
       MyBase.OnPaint(e)
