@@ -115,7 +115,9 @@ Namespace Stroma.Grid.Controls
         value = 0.0
         ' The Boolean passed to Parse must match the one FormatValue passes to Format, so text is
         ' read in the same mode it was shown in.
-        If Not column.IsAngleEnabled() Then
+        If column.GetAngleConverter() Is Nothing Then
+          If Not Double.TryParse(editString, value) Then value = Double.NaN
+        ElseIf Not column.IsAngleEnabled() Then
           value = column.GetAngleConverter().Parse(editString, False)
         Else
           value = column.GetAngleConverter().Parse(editString, True)
