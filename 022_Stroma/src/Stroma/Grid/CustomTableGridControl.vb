@@ -75,6 +75,9 @@ Partial Public Class CustomTableGridControl
                     Dim nextRow As New GridRow()
                     Dim values As String() = lines(i).Split(ControlChars.Tab)
                     Dim cellCount As Integer = System.Math.Min(Me.UU_UnitGrid1.PrimaryGrid.Columns.Count - startCol, values.Length) - 1
+                    For column As Integer = 0 To startCol - 1
+                        nextRow.Cells.Add(New GridCell())
+                    Next
                     For column As Integer = 0 To cellCount
                         Dim nextCell As New GridCell()
                         nextCell.Value = values(column)
