@@ -238,6 +238,26 @@ Partial Class NewDebugForm
         Return New DatamineHole.HolePoint(newPoint.x, newPoint.y, newPoint.z, xPointID)
     End Function
 
+    ''' <summary>
+    ''' Closes a collected ring: its plane runs through the first hole and the collar of the hole
+    ''' with key xLastHoleKey, which give its azimuth, dip and its origin on the path. Each hole's
+    ''' pivot is extended to hole burden, and the ring is added to xRings.
+    ''' </summary>
+    Private Sub mAddDatamineRing(xRing As DatamineRing, xLastHoleKey As Integer, xAegisPath As AegisPath, xRings As List(Of DatamineRing))
+        Dim xRingPlane As Plane3 = New Plane3(xRing.Holes(0).Points(0), xRing.Holes(0).Points(1), xRing.Holes(xLastHoleKey).Points(0))
+        Dim ringOrigin3 As Point3 = UUBase.Common.Math.Geometry.PiecewiseLinearPath3.FindIntersectionOfReferenceLineAndPlane(xAegisPath, xRingPlane)
+        xRing.Azimuth = mGetAzimuthFromPlane3(xRingPlane)
+        xRing.Dip = mGetDipFromPlane3(xRingPlane)
+        xRing.Origin = ringOrigin3
+
+        ' extend holes to hole burden
+        For Each hole As KeyValuePair(Of Integer, DatamineHole) In xRing.Holes
+            hole.Value.Pivot = mGetHoleExtendPivot(2.42, hole.Value.Points(0), hole.Value.Points(1), hole.Key)
+        Next
+
+        xRings.Add(xRing)
+    End Sub
+
     Private Sub mSelectPath1Flyout_Dialog_Accepted(sender As Object, e As EventArgs)
         ' The first CAD path is the ring set's reference line. The ring origins are intersections
         ' with it, so at least one path must exist.
@@ -293,18 +313,7 @@ Partial Class NewDebugForm
 
                         ElseIf Not xRingLayer = xDxfPolyline.Layer Then
                             ' New ring
-                            Dim xRingPlane As Plane3 = New Plane3(xCurrentDatamineRing.Holes(0).Points(0), xCurrentDatamineRing.Holes(0).Points(1), xCurrentDatamineRing.Holes(xHoleCounter - 1).Points(0))
-                            Dim ringOrigin3 As Point3 = UUBase.Common.Math.Geometry.PiecewiseLinearPath3.FindIntersectionOfReferenceLineAndPlane(xAegisPath, xRingPlane)
-                            xCurrentDatamineRing.Azimuth = mGetAzimuthFromPlane3(xRingPlane)
-                            xCurrentDatamineRing.Dip = mGetDipFromPlane3(xRingPlane)
-                            xCurrentDatamineRing.Origin = ringOrigin3
-
-                            ' extend holes to hole burden
-                            For Each hole As KeyValuePair(Of Integer, DatamineHole) In xCurrentDatamineRing.Holes
-                                hole.Value.Pivot = mGetHoleExtendPivot(2.42, hole.Value.Points(0), hole.Value.Points(1), hole.Key)
-                            Next
-
-                            xRingSets.Add(xCurrentDatamineRing)
+                            mAddDatamineRing(xCurrentDatamineRing, xHoleCounter - 1, xAegisPath, xRingSets)
                             xCurrentDatamineRing = New DatamineRing
                             xCurrentDatamineRing.Name = xDxfPolyline.Layer
                             xHoleCounter = 0
@@ -324,21 +333,8 @@ Partial Class NewDebugForm
             End If
         Next
 
-        ' No layer change follows the final ring, so its origin, azimuth, dip and pivots are set
-        ' here before it is added.
-        If xCurrentDatamineRing.Holes.Count > 0 Then
-            Dim xLastRingPlane As Plane3 = New Plane3(xCurrentDatamineRing.Holes(0).Points(0), xCurrentDatamineRing.Holes(0).Points(1), xCurrentDatamineRing.Holes(xHoleCounter - 1).Points(0))
-            Dim xLastRingOrigin As Point3 = UUBase.Common.Math.Geometry.PiecewiseLinearPath3.FindIntersectionOfReferenceLineAndPlane(xAegisPath, xLastRingPlane)
-            xCurrentDatamineRing.Azimuth = mGetAzimuthFromPlane3(xLastRingPlane)
-            xCurrentDatamineRing.Dip = mGetDipFromPlane3(xLastRingPlane)
-            xCurrentDatamineRing.Origin = xLastRingOrigin
-
-            For Each xLastHole As KeyValuePair(Of Integer, DatamineHole) In xCurrentDatamineRing.Holes
-                xLastHole.Value.Pivot = mGetHoleExtendPivot(2.42, xLastHole.Value.Points(0), xLastHole.Value.Points(1), xLastHole.Key)
-            Next
-
-            xRingSets.Add(xCurrentDatamineRing)
-        End If
+        ' No layer change follows the final ring, so it is closed here the same way.
+        If xCurrentDatamineRing.Holes.Count > 0 Then mAddDatamineRing(xCurrentDatamineRing, xHoleCounter - 1, xAegisPath, xRingSets)
 
         Me.mCreateRingSetFromRings(xRingSets)
 
