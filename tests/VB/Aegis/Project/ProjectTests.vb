@@ -218,12 +218,10 @@ Namespace Aegis.Project
 
         <Fact>
         Public Sub BulkSplitKeepsTheLowerPieceWhenALaterDistanceLiesPastTheCharge()
-            Dim ringSet As Global.Aegis.RingSet = Nothing
-            Dim project = NewProjectWithRingSet(ringSet)
-            Dim re = ringSet.RingEntities(0)
+            Dim charge As Charge = Nothing
+            Dim re = NewRingWithOneCharge(charge)
             Dim hole = re.Ring.Holes(0)
-            hole.Charges.Clear()
-            hole.Charges.Add(New Charge(hole.Polyline.CloneSection(2.0, 8.0), Explosive, 0.04))
+            Dim project = re.RingSet.Scenario.Project
             Dim panel As New Global.Aegis.BulkOpSplitCharge(New Global.Aegis.GlobalSettings() With {.ActiveProject = project})
             DirectCast(panel.Controls.Find("DistanceFromCollarTextbox", True).Single(), Global.CalteNor.Common.BindingComponents.UnitNumericDisplayDelimitedTextbox).Values = New List(Of Double) From {5.0, 12.0}
             Dim ticked As New Global.Aegis.SelectableRingObjectsTree.CheckedItems(re)
@@ -263,15 +261,12 @@ Namespace Aegis.Project
         ''' <summary>The timing window's check on close (TimingManager, through ScenarioBlastsBackup): a primer added since it opened is a change.</summary>
         <Fact>
         Public Sub PrimerAddedSinceTheTimingWindowOpenedIsAChange()
-            Dim ringSet As Global.Aegis.RingSet = Nothing
-            Dim project = NewProjectWithRingSet(ringSet)
-            Dim hole = ringSet.RingEntities(0).Ring.Holes(0)
-            hole.Charges.Clear()
-            hole.Charges.Add(New Charge(hole.Polyline.CloneSection(2.0, 8.0), Explosive, 0.04))
-            Dim backup As New Global.Aegis.ScenarioBlastsBackup(project.ActiveScenario)
+            Dim charge As Charge = Nothing
+            Dim re = NewRingWithOneCharge(charge)
+            Dim backup As New Global.Aegis.ScenarioBlastsBackup(re.RingSet.Scenario)
             Assert.False(backup.BlastChanged)
 
-            hole.Charges(0).primingPoints.Add(New PrimingPoint(1, hole.Charges(0), Nothing, Nothing, 1, 1))
+            charge.primingPoints.Add(New PrimingPoint(1, charge, Nothing, Nothing, 1, 1))
             Assert.True(backup.BlastChanged)
         End Sub
 
