@@ -374,7 +374,7 @@ Public MustInherit Class CADEntity
             Case TextAlignment.BottomLeft
                 style = devDept.Eyeshot.Entities.Text.alignmentType.BaselineLeft
             Case TextAlignment.BottomRight
-                style = devDept.Eyeshot.Entities.Text.alignmentType.TopRight
+                style = devDept.Eyeshot.Entities.Text.alignmentType.BaselineRight
         End Select
 
         devDeptText = New devDept.Eyeshot.Entities.Text(convert(plane), text, height, style)
@@ -441,6 +441,17 @@ Public MustInherit Class CADEntity
 
         If _blockRefSliced IsNot Nothing AndAlso viewport.Entities.Contains(_blockRefSliced) Then
             viewport.Entities.Remove(_blockRefSliced)
+        End If
+
+        If _blockNameSliced IsNot Nothing Then
+            viewport.Blocks.Remove(_blockNameSliced)
+        End If
+        If _EntitiesSliced IsNot Nothing Then
+            _EntitiesSliced.Entities.Clear()
+            _EntitiesSliced.Dispose()
+        End If
+        If _blockRefSliced IsNot Nothing Then
+            _blockRefSliced.Dispose()
         End If
 
         ' Every call builds a fresh sliced block under a new name, so a changed working plane is

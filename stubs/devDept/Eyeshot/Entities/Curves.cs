@@ -152,7 +152,7 @@ namespace devDept.Eyeshot.Entities
         {
             MiddleCenter,
             BaselineLeft,
-            TopRight
+            BaselineRight
         }
 
         public string TextString { get; set; }
