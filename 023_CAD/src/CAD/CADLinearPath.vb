@@ -216,8 +216,13 @@ Public Class CADLinearPath
     End Function
 
     Friend Sub disposeDevDeptEntity(ByVal viewport As CADViewportWithOverlay) Implements ILocalCADEntity.disposeDevDeptEntity
-        ' Only the path is cleared. The next devDeptEntity call builds a new block under a new
-        ' number and adds it to the viewport.
+        ' The block is removed from the viewport and the path, block and reference are cleared. The
+        ' next devDeptEntity call builds a new block under a new number and adds it to the viewport.
+        If _devDeptBlock IsNot Nothing Then
+            viewport.Blocks.Remove(_devDeptBlock)
+        End If
+        _devDeptBlock = Nothing
+        _devDeptBlockRef = Nothing
         devDeptLinearPath = Nothing
     End Sub
 
