@@ -171,6 +171,7 @@ Partial Public Class CADPlane
             If points.Count = 4 AndAlso (Not _viewing_quad Is Nothing OrElse Not Me.ViewingRectangle Is Nothing) Then
                 _viewing_quad = CADMesh.createConcaveSuface(points, _color)
                 _viewing_quad.Visible = _visible
+                _viewing_quad.brightness = If(_selected, Intensity.bright, Intensity.normal)
             End If
         End If
     End Sub
