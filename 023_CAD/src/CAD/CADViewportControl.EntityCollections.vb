@@ -23,9 +23,9 @@ Partial Public Class CADViewportControl
                         ' Only outlines whose EntityData is this exact mesh instance are dropped.
                         ' Outlines of other meshes stay.
                         If TypeOf (Entity.EntityData) Is CADMesh AndAlso CType(Entity.EntityData, CADMesh) Is mesh Then
-                            ' The outline is taken out of _block and out of the tracking list
-                            ' together, so the two stay in step.
-                            _block.Entities.Remove(Entity)
+                            ' The outline's clone (found by its mesh) is taken out of _block and
+                            ' the outline out of the tracking list together, so the two stay in step.
+                            _block.Entities.Remove(_block.Entities.FirstOrDefault(Function(c) c.EntityData Is mesh))
                             _linearPaths.RemoveAt(i)
                         End If
                     Next
@@ -77,7 +77,7 @@ Partial Public Class CADViewportControl
                 For i As Integer = _linearPaths.Count - 1 To 0 Step -1
                     Dim Entity As LinearPath = _linearPaths(i)
                     If TypeOf (Entity.EntityData) Is CADMesh AndAlso CType(Entity.EntityData, CADMesh) Is mesh Then
-                        CADViewport.Entities.Remove(Entity)
+                        _block.Entities.Remove(_block.Entities.FirstOrDefault(Function(c) c.EntityData Is mesh))
                         _linearPaths.RemoveAt(i)
                     End If
                 Next
