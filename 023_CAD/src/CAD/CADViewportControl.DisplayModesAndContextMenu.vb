@@ -156,12 +156,12 @@ Partial Public Class CADViewportControl
         Set
             If Me._isShowSilhouettes <> value Then
                 Me._isShowSilhouettes = value
-                ' This toggle works through the rendered shadow mode: on sets planar shadows, off
-                ' removes them.
+                ' This toggle works through the rendered silhouette drawing mode: on draws them
+                ' always, off removes them.
                 If Me._isShowSilhouettes Then
-                    CADViewport.Rendered.ShadowMode = shadowType.Planar
+                    CADViewport.Rendered.SilhouettesDrawingMode = silhouettesDrawingType.Always
                 Else
-                    CADViewport.Rendered.ShadowMode = shadowType.None
+                    CADViewport.Rendered.SilhouettesDrawingMode = silhouettesDrawingType.None
                 End If
                 Dim handler As PropertyChangedEventHandler = Me.PropertyChangedEvent
                 If (handler IsNot Nothing) Then
