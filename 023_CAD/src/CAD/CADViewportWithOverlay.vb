@@ -226,7 +226,7 @@ Public Class CADViewportWithOverlay
     Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
 
         If ActiveViewport.ToolBars.Count = 0 Then
-            ActiveViewport.ToolBars.SetValue(New devDept.Eyeshot.ToolBar, 0)
+            ActiveViewport.ToolBars = New devDept.Eyeshot.ToolBar() {New devDept.Eyeshot.ToolBar}
         End If
 
         ' Clicks on the toolbar go only to the base control and never add a point.
@@ -404,6 +404,7 @@ Public Class CADViewportWithOverlay
             hintWindows.Add(New HintWindow(Me, message, controls, overlay, height))
         End If
 
+        If qAnimationTimer Is Nothing Then PlanarReflectionBuffer = Me.Rendered.PlanarReflections
         If qAnimationTimer Is Nothing Then qAnimationTimer = New Stopwatch()
         qAnimationTimer.Start()
     End Sub
@@ -420,7 +421,7 @@ Public Class CADViewportWithOverlay
     Public Sub panTo(ByVal targetRotation As Quaternion, targetPoint As Point3D, handler As operationFinishedDelegate)
         ' Planar reflections are switched off for the flight and restored from this field in
         ' operationFinished.
-        PlanarReflectionBuffer = Me.Rendered.PlanarReflections
+        If qAnimationTimer Is Nothing Then PlanarReflectionBuffer = Me.Rendered.PlanarReflections
         Me.Rendered.PlanarReflections = False
         If operationFinishedQueue Is Nothing Then operationFinishedQueue = New Queue(Of operationFinishedDelegate)()
         operationFinishedQueue.Enqueue(handler)
@@ -814,7 +815,7 @@ Public Class CADViewportWithOverlay
             If Not showUnits Then
                 Return value.ToString()
             End If
-            Return String.Format("{0}", value.ToString(), UnitConverter.TargetUnit)
+            Return String.Format("{0}{1}", value.ToString(), UnitConverter.TargetUnit)
         End If
     End Function
     ''' <summary>
