@@ -9,13 +9,13 @@ Public Module DevDeptHelpers
 
     ''' <summary>
     ''' Builds a flat mesh from the points in collection order and wraps it with the given colour.
-    ''' Null throws, and so does any collection with fewer than four points.
+    ''' Null throws, and so does any collection with fewer than three points.
     ''' </summary>
     Public Function CreateSurface(points As ICollection(Of Point3), color As Color) As CADMesh
         If points Is Nothing Then
             Throw New ArgumentNullException(NameOf(points))
         End If
-        If points.Count < 4 Then
+        If points.Count < 3 Then
             Throw New ArgumentOutOfRangeException(NameOf(points), "At least 3 points are required to create a surface mesh")
         End If
 
