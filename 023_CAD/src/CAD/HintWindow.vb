@@ -203,6 +203,7 @@ Public Class HintWindow
 		Dim g As Graphics = Graphics.FromImage(correspondingBitmap)
 		g.DrawImage(backdropBitmap, 0, 0, backdropBitmap.Width, _height)
 		g.Dispose()
+		backdropBitmap.Dispose()
 
 		' Generiere eine Textur, falls diese noch nicht existiert
 		If _textureId = 0 Then
@@ -277,6 +278,7 @@ Public Class HintWindow
 				Dim bmp As New Bitmap(c.Width, c.Height)
 				c.DrawToBitmap(bmp, New Rectangle(New Point(0, 0), New Size(c.Width, c.Height)))
 				copyBitmapIntoTexture(bmp, offset - c.Width, 13, textureDataCopy, correspondingBitmap.Width)
+				bmp.Dispose()
 				offset -= (c.Width + 1)
 				c.Visible = False
 			Next
@@ -315,6 +317,8 @@ Public Class HintWindow
 
 		OpenGL.gl.BindTexture(3553, 0)
 		gx.Dispose()
+		gb.Dispose()
+		correspondingBitmap.Dispose()
 	End Sub
 
 	''' <summary>
@@ -372,9 +376,8 @@ Public Class HintWindow
 		OpenGL.gl.Enable(3553) ' GL_TEXTURE_2D
 		OpenGL.gl.Enable(3042) ' GL_BLEND
 		OpenGL.gl.BindTexture(3553, _textureId)
-		' Alpha is 255 at offset 0 and about 0 at -128 px. CByte throws outside 0..255, so this
-		' holds only while the offset stays above about -128.
-		OpenGL.gl.Color4ub(255, 255, 255, CByte(255.0 + 1.99 * _currentOffsetInPixels))
+		' Alpha is 255 at offset 0 and about 0 at -128 px. Below about -128 it stays at 0.
+		OpenGL.gl.Color4ub(255, 255, 255, CByte(Math.Max(0.0, 255.0 + 1.99 * _currentOffsetInPixels)))
 		OpenGL.gl.Begin(7) ' GL_QUADS
 		OpenGL.gl.TexCoord2d(0.0, 0.0)
 		OpenGL.gl.Vertex2d(x, 0.0)
