@@ -30,7 +30,7 @@ Namespace UU_IO.DXF.Entities
             Dim newMeshFaces As New List(Of MeshFace)
 
             For Each face As DXFMeshFace In faces
-                Dim meshFace As MeshFace = New MeshFace(face.VerticeIndex)
+                Dim meshFace As MeshFace = New MeshFace(If(face.VerticeIndex Is Nothing, Nothing, face.VerticeIndex.Select(Function(i) i + index_offset).ToList()))
 
                 If meshFace IsNot Nothing Then
                     newMeshFaces.Add(meshFace)
