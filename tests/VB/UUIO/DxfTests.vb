@@ -57,6 +57,21 @@ Namespace UUIO
         End Sub
 
         <Fact>
+        Public Sub PointsAreReadInTheSameUnitsAsLines()
+            Dim content = String.Join(vbLf, {"0", "SECTION", "2", "ENTITIES",
+                "0", "POINT", "8", "Survey", "10", "32.8084", "20", "0", "30", "0",
+                "0", "LINE", "8", "Survey", "10", "0", "20", "0", "30", "0", "11", "32.8084", "21", "0", "31", "0",
+                "0", "ENDSEC", "0", "EOF"})
+            Dim doc As New DXFDocument(New LengthConverter(Length.Unit.m, Length.Unit.ft))
+            doc.Read(New MemoryStream(Text.Encoding.ASCII.GetBytes(content)))
+            Dim entities = doc.Sections(DXFDocument.ENTITIES)
+            Dim point = entities.Points.Single()
+            Assert.Equal(entities.Lines.Single().EndPoint.X, point.X, 9)
+            Assert.Equal(10.0, point.X, 4)
+            Assert.Equal("Survey", point.Layer)
+        End Sub
+
+        <Fact>
         Public Sub LayersLinesFacesAndBlockInsertsAreRead()
             Dim content = String.Join(vbLf, {
                 "0", "SECTION", "2", "TABLES", "0", "TABLE", "2", "LAYER", "0", "LAYER", "2", "Walls", "62", "5", "0", "ENDTAB", "0", "ENDSEC",

@@ -32,9 +32,10 @@ Namespace UU_IO.DXF.Entities
         End Function
 
         ''' <summary>
-        ''' The converter is not applied here, so point coordinates are returned exactly as stored.
+        ''' Without a converter, point coordinates are returned exactly as stored.
         ''' </summary>
         Public Overrides Function GetGeometry(ByVal unitConverter As UUBase.Common.Math.Units.UnitConverter) As UU_IO.DXF.Geometry.GeometricEntity
+            If unitConverter IsNot Nothing Then Return New UU_IO.DXF.Geometry.Point3D(unitConverter.ConvertToBase(X), unitConverter.ConvertToBase(Y), unitConverter.ConvertToBase(Z), Layer)
             Return ToPoint3D()
         End Function
 
