@@ -201,10 +201,11 @@ Public Class DXFVertex : Inherits DXFEntity : Implements IEquatable(Of DXFVertex
     Public Function ToMeshFace(Optional ByVal index_offset As Integer = 0) As MeshFace
 
         If Me.IsPolyfaceMeshVertex Then
-            ' Always builds four indices, even for a triangle. An index that was never read stays
-            ' 0 and becomes -index_offset. With indices 1, 2, 3, 4 and offset 1, the face is 0, 1,
-            ' 2, 3.
-            Return New MeshFace(New List(Of Integer)(New Integer() {Me.FaceVertex1 - index_offset, Me.FaceVertex2 - index_offset, Me.FaceVertex3 - index_offset, Me.FaceVertex4 - index_offset}))
+            ' Builds a fourth index only when one was read (non-zero), so a triangle keeps three.
+            ' With indices 1, 2, 3, 4 and offset 1, the face is 0, 1, 2, 3.
+            Dim indices As New List(Of Integer)(New Integer() {Me.FaceVertex1 - index_offset, Me.FaceVertex2 - index_offset, Me.FaceVertex3 - index_offset})
+            If Me.FaceVertex4 <> 0 Then indices.Add(Me.FaceVertex4 - index_offset)
+            Return New MeshFace(indices)
         Else
             Return Nothing
         End If
@@ -310,7 +311,8 @@ Public Class DXFVertex : Inherits DXFEntity : Implements IEquatable(Of DXFVertex
     End Function
 
     Public Overrides Function GetHashCode() As Integer
-        Return Me.X.GetHashCode() Xor Me.Y.GetHashCode() Xor Me.Z.GetHashCode()
+        ' Equality uses a tolerance, so only a constant hash stays consistent with Equals.
+        Return 0
     End Function
 
 #End Region
