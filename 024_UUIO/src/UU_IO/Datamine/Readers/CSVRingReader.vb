@@ -222,9 +222,11 @@ Namespace UU_IO.Datamine.Readers
             If matchingFormat Is Nothing Then Throw New CSVRingReader.InvalidRingFileFormatException(My.Resources.CSVRingReader_Error_UnrecognizedFormat, Me.FileName)
             _csvFormat = matchingFormat
 
+            _csvFormat.Errors.Clear()
             _Rings = _csvFormat.Parse(dt)
-            ' Errors accumulate across calls to Read, because neither this list nor the format's
-            ' list is cleared.
+            ' Errors from an earlier call to Read are discarded before the format's errors are
+            ' copied.
+            _errors.Clear()
             _errors.AddRange(_csvFormat.Errors)
         End Sub
 
