@@ -13,12 +13,13 @@ Namespace Aegis.MainWindow
             Dim settings As New Global.Aegis.GlobalSettings()
             Dim main As New Global.Aegis.Main(settings)
             Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".csv")
-            ' Two rings 3 m apart, of three and two holes; each hole's collar and toe are a row each.
+            ' Two rings 3 m apart, of three and two holes; every row holds its ring's origin, and each hole's collar and toe
+            ' are a row each, as the program's ring listing writes them.
             Dim rows As New List(Of String) From {"RING,AZIMUTH,DIP,HOLE,PTN,XORIG,YORIG,ZORIG,XP,YP,ZP"}
             For Each ring In {(Name:="R1", Y:=0, Holes:=3), (Name:="R2", Y:=3, Holes:=2)}
                 For h = 1 To ring.Holes
-                    rows.Add($"{ring.Name},90,90,1,H{h},0,{ring.Y},0,0,{ring.Y},-1")
-                    rows.Add($"{ring.Name},90,90,2,H{h},{(h - 2) * 5},{ring.Y},10,0,{ring.Y},-1")
+                    rows.Add($"{ring.Name},90,90,1,H{h},0,{ring.Y},0,0,{ring.Y},1")
+                    rows.Add($"{ring.Name},90,90,2,H{h},0,{ring.Y},0,{(h - 2) * 5},{ring.Y},10")
                 Next
             Next
             IO.File.WriteAllLines(file, rows)

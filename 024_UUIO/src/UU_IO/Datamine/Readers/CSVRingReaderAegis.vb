@@ -148,9 +148,9 @@ Namespace UU_IO.Datamine.Readers
 
                 If nnHoles.Count > 0 Then
 
-                    ' For an existing hole only the heel is appended. This row's toe is ignored,
+                    ' For an existing hole only this row's toe is appended. This row's heel is ignored,
                     ' and the pivot stays as set by the hole's first row.
-                    nnHoles.First().Points.Add(heelPoint)
+                    nnHoles.First().Points.Add(toePoint)
                 Else
                     Dim newHole As New DatamineHole()
                     newHole.Name = rowVals(My.Resources.AegisRingHeadings_PTN).ToString()
