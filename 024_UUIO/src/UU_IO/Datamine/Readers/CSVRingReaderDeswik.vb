@@ -44,7 +44,7 @@ Partial Public Class CSVRingReaderDeswik
   Public Const CHARGE_TOE As String = "Charge Toe" 'm from collar
 
   Private ReadOnly mandatoryColumns() As String = New String() {HOLEID, RINGID} 'mandatory columns
-  Private ReadOnly optionalColumns() As String = New String() {PIVOTHEIGHT, DIAMETER, COMMENTS, BT, EXPLOSIVE_NAME, CHARGE_COLLAR, CHARGE_TOE}
+  Private ReadOnly optionalColumns() As String = New String() {PIVOTHEIGHT, DIAMETER, COMMENTS, BT, RIG, EXPLOSIVE_NAME, CHARGE_COLLAR, CHARGE_TOE}
 
 #End Region
   Private ReadOnly headerComparer As IEqualityComparer(Of String)
@@ -78,6 +78,7 @@ Partial Public Class CSVRingReaderDeswik
 
   Private Function GetRadius(r As DataRow, dt As DataTable) As Double?
     'DIAMETER
+    If Not hasColumn(DIAMETER) Then Return Nothing
     Dim strDiameter As String = r.Field(Of String)(DIAMETER)
     Dim value As Double = calmeZo.Utilities.Strings.StringExtensions.ExtractDouble(strDiameter)
     ' No radius is returned here, so the hole keeps its existing radius.
@@ -131,7 +132,7 @@ Partial Public Class CSVRingReaderDeswik
       Dim strHeader As String
       strHeader = If(c = Aspect.Collar, COLLAR_XYZ, TOE_XYZ)
       ' Expects "x:y:z". Parts after the third are ignored.
-      lstXYZ = r.Field(Of String)(strHeader).Split(":"c)
+      lstXYZ = If(r.Field(Of String)(strHeader), String.Empty).Split(":"c)
     Else
       Dim lstMandatory() As String
       lstMandatory = If(c = Aspect.Collar, COLLAR_COL, TOE_COL)
@@ -143,6 +144,7 @@ Partial Public Class CSVRingReaderDeswik
 
 
   Private Function ToHolePoint(lstXYZ() As String, j As Integer) As DatamineHole.HolePoint
+    If lstXYZ.Length < 3 Then Return Nothing
     Dim x As Double = ParseLength(lstXYZ(0))
     Dim y As Double = ParseLength(lstXYZ(1))
     Dim z As Double = ParseLength(lstXYZ(2))
@@ -160,7 +162,7 @@ Partial Public Class CSVRingReaderDeswik
     ' ****************************************
 
     'PivotHeight from collar to pivot
-    Dim pivotHeight As Double = ParseLength(r.Field(Of String)(CSVRingReaderDeswik.PIVOTHEIGHT))
+    Dim pivotHeight As Double = If(hasColumn(PIVOTHEIGHT), ParseLength(r.Field(Of String)(CSVRingReaderDeswik.PIVOTHEIGHT)), 0)
     If Double.IsNaN(pivotHeight) Then
       AddError(r, My.Resources.StringResources.str_empty_Pivot_Height)
       ' With no height, the pivot falls on the collar.
@@ -381,7 +383,7 @@ Partial Public Class CSVRingReaderDeswik
 
         If hasColumn(COMMENTS) Then newHole.Comments = r.Field(Of String)(COMMENTS)
 
-        If hasColumn(BT) Then newHole.BreakThrough = r.Field(Of String)(BT).ToLower().Contains("true")
+        If hasColumn(BT) Then newHole.BreakThrough = If(r.Field(Of String)(BT), String.Empty).ToLower().Contains("true")
 
 
         AddCharge(newHole, r)
