@@ -76,14 +76,14 @@ Namespace UU_IO.Datamine.Readers
         End Sub
 
         Private Sub pp_ReportPointProgress(ByVal cnt As Integer)
-            ' Worked example: with pp_progressRange 0.4, cnt 100 reports 40.
-            RaiseEvent ReportProgress(CInt(cnt * Me.pp_progressRange))
+            ' Worked example: with pp_progressRange 0.4, cnt 100 reports 20.
+            RaiseEvent ReportProgress(CInt(0.5 * cnt * Me.pp_progressRange))
         End Sub
 
         Private Sub pp_ReportTriangleProgress(ByVal cnt As Integer)
             ' Ends at 50 for cnt 100 whatever the range is; with range 0.4, cnt 0 gives 20 and cnt
-            ' 100 gives 0.5*100*0.6 + 20 = 50. pp_CreateAdjacencyList reports 50 to 100 after
-            ' this.
+            ' 100 gives 0.5*100*0.6 + 20 = 50. pp_CreateMeshes reports 92 and 94, and
+            ' pp_CreateAdjacencyList 94 to 100, after this.
             RaiseEvent ReportProgress(CInt(0.5 * cnt * (1 - Me.pp_progressRange) + Me.pp_progressRange * 50))
         End Sub
 
@@ -312,28 +312,28 @@ Namespace UU_IO.Datamine.Readers
         ''' throws on a repeat.
         ''' </summary>
         Private Function pp_CreateAdjacencyList(ByVal triangles As ICollection(Of WireframeTriangle)) As Dictionary(Of Integer, List(Of EdgeOnlyByVertexIDCache))
-            ' Example: 250 triangles gives a step of 2, reporting 50 + cntr/250*50, that is 50 to
+            ' Example: 250 triangles gives a step of 2, reporting 94 + cntr/250*6, that is 94 to
             ' 100. Under 100 triangles the step is 0 and nothing is reported; the progcntr > 0
             ' test also prevents Mod by zero, which throws for integers.
             Dim progcntr As Integer = triangles.Count \ 100
             Dim cntr As Integer = 0
 
             Dim edgedict As New Dictionary(Of EdgeOnlyByVertexIDCache, EdgeOnlyByVertexIDCache)
-            Const Basevalue As Double = 50.0
+            Const Basevalue As Double = 94.0
 
             Dim Tria2EdgeDict As New Dictionary(Of Integer, List(Of EdgeOnlyByVertexIDCache))
 
             For Each Triangle As WireframeTriangle In triangles
                 cntr += 1
                 If progcntr > 0 AndAlso (cntr Mod progcntr = 0) Then
-                    RaiseEvent ReportProgress(CInt(Basevalue + cntr / triangles.Count * (50.0)))
+                    RaiseEvent ReportProgress(CInt(Basevalue + cntr / triangles.Count * (100.0 - Basevalue)))
                 End If
 
                 Dim TriangleEdges As New List(Of EdgeOnlyByVertexIDCache)
                 For i As Integer = 0 To 2
                     Dim t() As Integer = {Triangle.PID1, Triangle.PID2, Triangle.PID3}
-                    ' The pair is ordered, so (a,b) and (b,a) are different keys.
-                    Dim edge As EdgeOnlyByVertexIDCache = New EdgeOnlyByVertexIDCache(t(i), t((i + 1) Mod 3))
+                    ' The pair is stored lowest ID first, so (a,b) and (b,a) give the same key.
+                    Dim edge As EdgeOnlyByVertexIDCache = New EdgeOnlyByVertexIDCache(Math.Min(t(i), t((i + 1) Mod 3)), Math.Max(t(i), t((i + 1) Mod 3)))
 
                     If edgedict.ContainsKey(edge) Then
                         edge = edgedict.Item(edge)
@@ -442,6 +442,7 @@ Namespace UU_IO.Datamine.Readers
                         triangleIDlist.Add(triangle.ID)
                     Else
                         triangleIDlist = New List(Of Integer)(2)
+                        triangleIDlist.Add(triangle.ID)
                         edgedict.Add(edge, triangleIDlist)
                     End If
                 Next
@@ -473,8 +474,6 @@ Namespace UU_IO.Datamine.Readers
                 pp_RemoveDoubleTriangles()
             End If
 
-            RaiseEvent ReportProgress(100)
-
             '' Separate triangles per group or surface
             Dim triangleGroups As New Dictionary(Of String, List(Of WireframeTriangle))
             For Each triangle As WireframeTriangle In Me.pp_triangles.Values
@@ -501,7 +500,7 @@ Namespace UU_IO.Datamine.Readers
                             Continue For
                         End If
                         Dim alltriangles As List(Of WireframeTriangle) = pp_GetAdjacentTrianglesList(tri, Triangle2EdgeDict)
-                        m = pp_CreateMesh(alltriangles)
+                        Me.meshes.Add(pp_CreateMesh(alltriangles))
                     Next
                 Else
                     m = pp_CreateMesh(kvp.Value)
@@ -527,12 +526,14 @@ Namespace UU_IO.Datamine.Readers
                     k.Value.First().Tag = String.Empty
                 End If
             Next
+
+            RaiseEvent ReportProgress(100)
         End Sub
 
         Private Function CreateTag(ByVal triangles As List(Of WireframeTriangle)) As String
             Dim token As New TokenCounter()
 
-            For Each tr In Me.pp_triangles.Values
+            For Each tr In triangles
                 If tr.M4DNUM >= 0 AndAlso tr.M4DNUM <= 255 Then
                     token.Add(String.Format(LanguageTranslationString.DataMineMeshReader_50, tr.M4DNUM))
                 End If
