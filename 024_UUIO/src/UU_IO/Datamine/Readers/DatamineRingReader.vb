@@ -23,7 +23,7 @@ Namespace UU_IO.Datamine.Readers
             "xpivot", "ypivot", "zpivot",
             "x1", "x2", "y1", "y2", "z1", "z2",
             "sector_number", "ring_number", "hole_number", "original_hole_number",
-            "Azimuth", "Dip"
+            "azimuth", "dip"
         }
 
         Private _dataRings As List(Of DatamineRing)
