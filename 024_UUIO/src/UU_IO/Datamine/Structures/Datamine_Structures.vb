@@ -30,11 +30,11 @@ Public Class Point
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Overrides Function GetHashCode() As Integer
-        ' This throws when Id is Nothing, so Id must be set before the point is hashed or used as
-        ' a set member or dictionary key. Xor ignores order, so swapping X and Y keeps the hash,
+        ' A missing Id hashes like an empty one, as Equals treats Nothing and "" as equal.
+        ' Xor ignores order, so swapping X and Y keeps the hash,
         ' but Equals still tells the two points apart.
         Return Me.X.GetHashCode() Xor Me.Y.GetHashCode() Xor _
-               Me.Z.GetHashCode() Xor Me.Id.GetHashCode()
+               Me.Z.GetHashCode() Xor If(Me.Id, String.Empty).GetHashCode()
     End Function
 
     Shared Sub New()
