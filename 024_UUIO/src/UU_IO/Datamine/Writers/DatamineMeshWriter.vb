@@ -208,11 +208,12 @@ Namespace UU_IO.Datamine.Writers
             If pointEnumerator Is Nothing Then
                 ' Path numbers count from 1.
                 currentIndex = currentIndex + 1
-                pathEnumerator.MoveNext()
-                pointEnumerator = pathEnumerator.Current.points.GetEnumerator()
+                Do
+                    pathEnumerator.MoveNext()
+                    pointEnumerator = pathEnumerator.Current.points.GetEnumerator()
+                Loop Until pointEnumerator.MoveNext()
                 Dim colorMap As New DatamineColorPaletteMap
                 currentColorIndex = colorMap.GetNearestIndex(pathEnumerator.Current.ImportedColor)
-                pointEnumerator.MoveNext()
             End If
             ' LENGTH is the point's 1-based position within its path. With paths of 3 and 2
             ' points, LENGTH runs 1,2,3,1,2 and IPATH runs 1,1,1,2,2.
