@@ -148,7 +148,7 @@ Public Class DataminePointWithAttributesWriter
 				Dim _char As New List(Of Char)
 				Dim str As String = difficultyAsUnicode
 				Dim i As Integer = 0
-				Do While i < str.Length
+				Do While i < str.Length AndAlso field_index < num_fields
 
 					ch = str(i)
 					_char.Add(ch)
