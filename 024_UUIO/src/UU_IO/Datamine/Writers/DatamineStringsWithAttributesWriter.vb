@@ -36,7 +36,7 @@ Namespace UU_IO.Datamine.Writers
                 ' Alphanumeric fields are numbered after the eight numeric fields above, so the
                 ' first attribute field is 9.
                 Dim index As Integer = 9
-                For Each kvp As KeyValuePair(Of String, Integer) In _attributeLengths
+                For Each kvp As KeyValuePair(Of String, Integer) In If(_attributeLengths, New Dictionary(Of String, Integer))
                     ' Each attribute needs one field per 4-character word. For example, a length
                     ' of 10 gives words 1, 2 and 3 under the same field name.
                     For j As Double = 1 To Math.Ceiling(kvp.Value / 4)
@@ -86,6 +86,7 @@ Namespace UU_IO.Datamine.Writers
                         Dim used_words As Integer = 0
                         Dim buffer As New List(Of Char)
                         For Each ch As Char In text
+                            If used_words >= words Then Exit For
                             buffer.Add(ch)
                             If buffer.Count = 4 Then
                                 buffer.AddRange(blanks)
