@@ -101,6 +101,10 @@ Namespace UU_IO
 			Loop
 		End Sub
 
+		Private Shared Function TryParseCoordinate(text As String, ByRef value As Double) As Boolean
+			Return Double.TryParse(text, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, value) OrElse Double.TryParse(text, value)
+		End Function
+
 		Private Function StreamIntoMemory(sr As IO.StreamReader) As Dictionary(Of String, Dictionary(Of String, SurveyedPoint))
 			Dim resDict As Dictionary(Of String, Dictionary(Of String, SurveyedPoint))
 
@@ -134,13 +138,13 @@ Namespace UU_IO
 				Dim pointBreakthrough As Boolean? = Nothing
 				Dim pointComments As String = String.Empty
 
-				If Double.TryParse(sPart(csvPointXLocation), xPoint) = False Then
+				If TryParseCoordinate(sPart(csvPointXLocation), xPoint) = False Then
 					Throw New UU_IO.AbstractRingReader.RingReaderException("Unable to cast value to double. Value = ")
 				End If
-				If Double.TryParse(sPart(csvPointYLocation), yPoint) = False Then
+				If TryParseCoordinate(sPart(csvPointYLocation), yPoint) = False Then
 					Throw New UU_IO.AbstractRingReader.RingReaderException("Unable to cast value to double. Value = ")
 				End If
-				If Double.TryParse(sPart(csvPointZLocation), zPoint) = False Then
+				If TryParseCoordinate(sPart(csvPointZLocation), zPoint) = False Then
 					Throw New UU_IO.AbstractRingReader.RingReaderException("Unable to cast value to double. Value = ")
 				End If
 				' Optional columns are bounds-checked, so shorter rows simply omit them. An
@@ -148,7 +152,7 @@ Namespace UU_IO
 				If csvPointRadiusLocation >= 0 AndAlso csvPointRadiusLocation < sPart.Count Then
 					If String.IsNullOrEmpty(sPart(csvPointRadiusLocation)) = False Then
 						Dim dNum As Double
-						If Double.TryParse(sPart(csvPointRadiusLocation), dNum) = True Then
+						If TryParseCoordinate(sPart(csvPointRadiusLocation), dNum) = True Then
 							pointRadius = dNum
 						Else
 							bPointParsingQuestion = True

@@ -74,6 +74,23 @@ Namespace Aegis.ImportExport
         End Sub
 
         <Fact>
+        Public Sub DotDecimalsAreReadAsSuchWhereTheMachineWritesACommaDecimal()
+            Dim settings = NewSettings()
+            Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Try
+                Using form As New Global.Aegis.SurveyedHoles_FileImportForm2(settings)
+                    Import(form, SurveyFile("R1,H2,2,0,0", "R1,H2,2.5,0,10"))
+                    form.GetType().GetMethod("OkButton_Click", Flags).Invoke(form, {form, EventArgs.Empty})
+                End Using
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = culture
+            End Try
+            Dim holes = settings.ActiveProject.Scenarios.Last().RingSets.Single().RingEntities.Single().Ring.Holes
+            Assert.True(holes.Single(Function(h) h.Id = "H2").Toe.EffectivelyEquals(New Point3(2.5, 0, 10), 0.000001))
+        End Sub
+
+        <Fact>
         Public Sub AFileWhoseExtensionIsInCapitalsIsRead()
             Dim file = Path.Combine(_folder, "SURVEY.CSV")
             IO.File.Move(SurveyFile("R1,H1,0,0,0", "R1,H1,0,0,10"), file)
