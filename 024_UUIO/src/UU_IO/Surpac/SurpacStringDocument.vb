@@ -156,7 +156,7 @@ Namespace UU_IO.Surpac
                 Dim record_builder = New SurpacStringDocument.DValueBuilder(ScaleFactor)
                 Dim previous_point As Point3 = Nothing
                 Dim index = 1
-                Dim count = points.Count
+                Dim count = points.Count(Function(p) p IsNot Nothing)
                 For Each it In points
                     ' Nothing points are skipped and use no point number or index.
                     If it IsNot Nothing Then
@@ -418,9 +418,9 @@ Namespace UU_IO.Surpac
             record = New List(Of String)
             record.Add(Me.StringNumber.ToString)
             ' Fields are written as string number, Y, X, Z; Y comes before X.
-            record.Add(Me.Y.ToString)
-            record.Add(Me.X.ToString)
-            record.Add(Me.Z.ToString)
+            record.Add(Me.Y.ToString(CultureInfo.InvariantCulture))
+            record.Add(Me.X.ToString(CultureInfo.InvariantCulture))
+            record.Add(Me.Z.ToString(CultureInfo.InvariantCulture))
             If Me.DValues IsNot Nothing AndAlso Me.DValues.Count > 0 Then
                 For Each i In Me.DValues
                     ' Each occurrence of the join character is replaced, so a D value can never
