@@ -186,8 +186,8 @@ Public Class SurveyedHolesIREDESReader
     End Sub
 
     ''' <summary>
-    ''' Handles both CreationDate and ModifDate. When both carry a date, the one read last sets the
-    ''' file date.
+    ''' Handles both CreationDate and ModifDate. Only a Created element sets the file date; the
+    ''' program identifier is read as text and skipped.
     ''' </summary>
     Private Sub ReadNodeCreationDate(rtr As XmlTextReader, ByRef inputFile As SurveyedFileContents)
         Dim elementname As String
@@ -205,7 +205,11 @@ Public Class SurveyedHolesIREDESReader
                 value = rtr.Name
 
                 Select Case value
-                    Case "Created", "ModProgID"
+                    Case "ModProgID"
+                        ' The program identifier is plain text and is not part of the date.
+                        rtr.Read()
+
+                    Case "Created"
                         Try
                             ' Reads the content as an xs:dateTime and moves past the end element,
                             ' so the loop does not call Read for this node.
