@@ -46,6 +46,7 @@ Namespace UU_IO
             context = New XmlParserContext(Nothing, nsMgr, Nothing, XmlSpace.None)
 
             reader = Nothing
+            unit = UnitType.Metric
 
             ' These snapshots copy the lists, not the items in them. The restore therefore drops
             ' rings that were added, but does not undo values written onto existing items, such as
@@ -99,6 +100,7 @@ Namespace UU_IO
         Private Sub LoadFromOldBitControlFileStructure(ByVal reader As XmlTextReader)
             Dim versionPending As Boolean
             Dim holesPending As Boolean
+            Dim positioned As Boolean
 
             If Not reader.Name.Equals("Project") Then
                 Throw New RingReaderException(String.Format("Invalid xml structure {0}", GetTextReaderPosErrorMesage(reader)))
@@ -107,7 +109,8 @@ Namespace UU_IO
             versionPending = True
             holesPending = True
 
-            While reader.Read()
+            While positioned OrElse reader.Read()
+                positioned = False
                 If reader.NodeType = XmlNodeType.Element Then
                     Select Case reader.Name
                         Case "Version"
@@ -116,6 +119,7 @@ Namespace UU_IO
                             End If
                             ParseInfoVersion(reader)
                             versionPending = False
+                            positioned = True
                         Case "Holes"
                             If Not holesPending Then
                                 Throw New RingReaderException(String.Format("Invalid xml structure {0}", GetTextReaderPosErrorMesage(reader)))
@@ -124,6 +128,7 @@ Namespace UU_IO
                             ' front of the ones read here.
                             _rings.AddRange(ParseRings(reader))
                             holesPending = False
+                            positioned = True
                     End Select
                 End If
 
@@ -145,6 +150,7 @@ Namespace UU_IO
         ''' </summary>
         Private Sub ParseInfoVersion(ByVal reader As XmlTextReader)
             Dim processDetected As Boolean
+            Dim positioned As Boolean
 
             If Not reader.Name.Equals("Version") Then
                 Throw New RingReaderException(String.Format("Invalid xml structure {0}", GetTextReaderPosErrorMesage(reader)))
@@ -152,7 +158,8 @@ Namespace UU_IO
 
             processDetected = True
 
-            While reader.Read()
+            While positioned OrElse reader.Read()
+                positioned = False
                 If reader.NodeType = XmlNodeType.Element Then
                     If reader.Name.Equals("CreationDate") Then
                         If Not processDetected Then
@@ -169,6 +176,7 @@ Namespace UU_IO
                             Throw New RingReaderException(String.Format("Error parsing 'CreationDate' {0}: - {1}", GetTextReaderPosErrorMesage(reader), ex.Message))
                         End Try
                         processDetected = False
+                        positioned = True
                         Continue While
                     End If
                 End If
@@ -188,6 +196,7 @@ Namespace UU_IO
                             Throw New RingReaderException(String.Format("form not supportedTag 'Unit' seems to be missing {0}", GetTextReaderPosErrorMesage(reader)))
                         End If
                     End If
+                    positioned = True
                     Continue While
                 End If
 
@@ -212,6 +221,7 @@ Namespace UU_IO
             Dim y As Double?
             Dim z As Double?
             Dim pt As Point3
+            Dim positioned As Boolean
 
             If SurveyedCurves Is Nothing Then
                 Exit Sub
@@ -225,7 +235,8 @@ Namespace UU_IO
             y = Nothing
             z = Nothing
 
-            While reader.Read()
+            While positioned OrElse reader.Read()
+                positioned = False
                 If reader.NodeType = XmlNodeType.Element Then
                     Select Case reader.Name
                         Case "RayNum"
@@ -235,6 +246,7 @@ Namespace UU_IO
                                     ' example, RayNum 1 becomes key 0, and RayNum 0 or a negative
                                     ' value is rejected.
                                     num = reader.ReadElementContentAsInt - 1
+                                    positioned = True
                                     If num < 0 Then
                                         Throw New RingReaderException(String.Format("Invalid value for 'Rainum' {0}", GetTextReaderPosErrorMesage(reader)))
                                     End If
@@ -249,6 +261,7 @@ Namespace UU_IO
                             Try
                                 If x Is Nothing Then
                                     x = reader.ReadElementContentAsDouble()
+                                    positioned = True
                                 Else
                                     Throw New RingReaderException(String.Format("An 'X' element was detected more than once {0}", GetTextReaderPosErrorMesage(reader)))
                                 End If
@@ -259,6 +272,7 @@ Namespace UU_IO
                             Try
                                 If y Is Nothing Then
                                     y = reader.ReadElementContentAsDouble()
+                                    positioned = True
                                 Else
                                     Throw New RingReaderException(String.Format("An 'Y' element was detected more than once {0}", GetTextReaderPosErrorMesage(reader)))
                                 End If
@@ -270,6 +284,7 @@ Namespace UU_IO
                             Try
                                 If z Is Nothing Then
                                     z = reader.ReadElementContentAsDouble()
+                                    positioned = True
                                 Else
                                     Throw New RingReaderException(String.Format("An 'Z' element was detected more than once {0}", GetTextReaderPosErrorMesage(reader)))
                                 End If
@@ -328,6 +343,7 @@ Namespace UU_IO
             Dim holeName As String
             Dim SurveyedCurves As SortedList(Of Integer, Point3)
             Dim namePending As Boolean
+            Dim positioned As Boolean
 
             If Not reader.Name.Equals("Hole") Then
                 Throw New RingReaderException(String.Format("Invalid xml structure {0}", GetTextReaderPosErrorMesage(reader)))
@@ -340,12 +356,14 @@ Namespace UU_IO
             SurveyedCurves = New SortedList(Of Integer, Point3)
             namePending = True
 
-            While reader.Read
+            While positioned OrElse reader.Read
+                positioned = False
                 If reader.NodeType = XmlNodeType.Element Then
                     Select Case reader.Name
                         Case "Loc"
                             If String.IsNullOrWhiteSpace(loc) Then
                                 loc = reader.ReadElementContentAsString
+                                positioned = True
                             Else
                                 Throw New RingReaderException(String.Format("Unexpected tag 'Loc' {0}", GetTextReaderPosErrorMesage(reader)))
                             End If
@@ -353,6 +371,7 @@ Namespace UU_IO
                             Try
                                 If diam Is Nothing Then
                                     diam = reader.ReadElementContentAsDouble()
+                                    positioned = True
                                 Else
                                     Throw New RingReaderException(String.Format("Unexpected tag 'Diameter' {0}", GetTextReaderPosErrorMesage(reader)))
                                 End If
@@ -365,6 +384,7 @@ Namespace UU_IO
                                 ' any second Name tag.
                                 If namePending Then
                                     holeName = reader.ReadElementContentAsString
+                                    positioned = True
                                     If String.IsNullOrWhiteSpace(holeName) Then
                                         Throw New RingReaderException(String.Format("Empty 'Name' tag {0}", GetTextReaderPosErrorMesage(reader)))
                                     End If
@@ -379,6 +399,7 @@ Namespace UU_IO
                             Try
                                 If cen Is Nothing Then
                                     cen = reader.ReadElementContentAsBoolean()
+                                    positioned = True
                                 Else
                                     Throw New RingReaderException(String.Format("Unexpected 'Center' tag {0}", GetTextReaderPosErrorMesage(reader)))
                                 End If
@@ -431,6 +452,7 @@ Namespace UU_IO
             Dim holes As List(Of Hole)
             Dim namePending As Boolean
             Dim tmpring As Ring
+            Dim positioned As Boolean
 
             ' Guards against a Nothing reader before Name is accessed.
             If reader Is Nothing Then
@@ -444,7 +466,8 @@ Namespace UU_IO
             holes = New List(Of Hole)
             namePending = True
 
-            While reader.Read
+            While positioned OrElse reader.Read
+                positioned = False
                 If (reader.NodeType = XmlNodeType.Element) Then
                     Select Case reader.Name
                         Case "Hole"
@@ -454,6 +477,7 @@ Namespace UU_IO
                         Case "Name"
                             If namePending Then
                                 RingName = reader.ReadElementContentAsString
+                                positioned = True
                                 If String.IsNullOrWhiteSpace(RingName) Then
                                     Throw New RingReaderException(String.Format("Empty 'Name' tag {0}", GetTextReaderPosErrorMesage(reader)))
                                 Else
@@ -489,6 +513,7 @@ Namespace UU_IO
         Private Function ParseRings(ByVal reader As XmlTextReader) As List(Of Ring)
             Dim tmpList As List(Of Ring)
             Dim processDetected As Boolean
+            Dim positioned As Boolean
 
             If reader Is Nothing Then
                 Throw New RingReaderException(String.Format("Unexpected end of XML "))
@@ -501,7 +526,8 @@ Namespace UU_IO
 
             processDetected = True
 
-            While reader.Read()
+            While positioned OrElse reader.Read()
+                positioned = False
                 If reader.NodeType = XmlNodeType.Element Then
                     Select Case reader.Name
                         Case "Name"
@@ -509,6 +535,7 @@ Namespace UU_IO
                                 Throw New RingReaderException(String.Format("Invalid xml structure {0}", GetTextReaderPosErrorMesage(reader)))
                             End If
                             Dim setName = reader.ReadElementContentAsString()
+                            positioned = True
                             ' When more than one file-contents entry exists, the set name must
                             ' match the one already recorded in _ringSetId. Otherwise it is
                             ' recorded on the last entry and becomes _ringSetId.
