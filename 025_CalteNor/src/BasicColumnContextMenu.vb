@@ -37,7 +37,7 @@ Public Class BasicColumnContextMenu
 
         ' Exactly one selected column is required. This runs before the base popup and outside the
         ' check below.
-        ButtonItem3.Enabled = grid_panel.SelectedColumnCount = 1
+        ButtonItem3.Enabled = grid_panel IsNot Nothing AndAlso grid_panel.SelectedColumnCount = 1
         MyBase.Popup(p)
         If c.bs.czw(640) Then
             If grid_panel IsNot Nothing Then
