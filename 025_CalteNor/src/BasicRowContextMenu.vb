@@ -100,10 +100,10 @@ Public Class BasicRowContextMenu
             Next
 
             Me._paste_cells.Enabled = ((grid_panel.SelectedRowCount > 0) OrElse (grid_panel.SelectedCellCount > 0)) OrElse (grid_panel.SelectedRowCount > 0)
-            ' Taken together, these four buttons end up enabled whenever at least one row or cell
-            ' is selected.
-            Me._clear_cells.Enabled = ((can_clear_cells AndAlso (grid_panel.SelectedRowCount > 0)) OrElse (grid_panel.SelectedCellCount > 0)) OrElse (grid_panel.SelectedRowCount > 0)
-            Me._cut_cells.Enabled = ((can_clear_cells AndAlso (grid_panel.SelectedRowCount > 0)) OrElse (grid_panel.SelectedCellCount > 0)) OrElse (grid_panel.SelectedRowCount > 0)
+            ' Paste and copy end up enabled whenever at least one row or cell is selected; clear and
+            ' cut also need a selection with no read-only cell.
+            Me._clear_cells.Enabled = can_clear_cells AndAlso ((grid_panel.SelectedRowCount > 0) OrElse (grid_panel.SelectedCellCount > 0))
+            Me._cut_cells.Enabled = can_clear_cells AndAlso ((grid_panel.SelectedRowCount > 0) OrElse (grid_panel.SelectedCellCount > 0))
             Me._copy_cells.Enabled = ((can_clear_cells AndAlso (grid_panel.SelectedRowCount > 0)) OrElse (grid_panel.SelectedCellCount > 0)) OrElse (grid_panel.SelectedRowCount > 0)
 
             ' Delete is offered for a cells-only selection as well as for selected rows.
