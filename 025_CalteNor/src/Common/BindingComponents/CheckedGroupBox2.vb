@@ -132,16 +132,19 @@ Partial Public Class CheckedGroupBox2
 
         Dim textSize As SizeF = e.Graphics.MeasureString(CheckBox.Text, CheckBox.Font)
         Dim textRect As New RectangleF(CheckBox.Location, CheckBox.Size)
-        Dim textRegion As New Region(textRect)
-        ' Clipping out the check box bounds keeps the top border line from striking through the
-        ' title.
-        e.Graphics.ExcludeClip(textRegion)
+        Using textRegion As New Region(textRect)
+            ' Clipping out the check box bounds keeps the top border line from striking through the
+            ' title.
+            e.Graphics.ExcludeClip(textRegion)
+        End Using
         If m_DrawCurvedCorners Then
             Using curvedGroupBoxPen As New Pen(Me.m_BorderColor)
                 ' With the one-pixel shift in DrawRoundedRectangle, the top and left edges land on
                 ' the offset border line and the right and bottom edges sit two pixels inside.
                 clientRect.Inflate(-1, -1)
-                e.Graphics.DrawPath(curvedGroupBoxPen, DrawRoundedRectangle(clientRect, 12))
+                Using borderPath As System.Drawing.Drawing2D.GraphicsPath = DrawRoundedRectangle(clientRect, 12)
+                    e.Graphics.DrawPath(curvedGroupBoxPen, borderPath)
+                End Using
             End Using
         Else
             ControlPaint.DrawBorder(e.Graphics, clientRect, Me.m_BorderColor, ButtonBorderStyle.Solid)
