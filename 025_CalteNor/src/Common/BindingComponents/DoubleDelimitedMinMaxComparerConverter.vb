@@ -35,11 +35,11 @@ Public Class DoubleDelimitedMinMaxComparerConverter
             End If
             Dim val1 As Double
             Dim val2 As Double
-            If Not Double.TryParse(values(0), val1) Then
+            If Not Double.TryParse(values(0), System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, val1) Then
                 Throw New ArgumentException("the minimum value must be a number")
             End If
 
-            If Not Double.TryParse(values(1), val2) Then
+            If Not Double.TryParse(values(1), System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, val2) Then
                 Throw New ArgumentException("the maximum value must be a number")
             End If
 
@@ -57,7 +57,7 @@ Public Class DoubleDelimitedMinMaxComparerConverter
     Public Overrides Function ConvertTo(ByVal context As System.ComponentModel.ITypeDescriptorContext, ByVal culture As System.Globalization.CultureInfo, ByVal value As Object, ByVal destinationType As System.Type) As Object
         If destinationType Is GetType(String) AndAlso Not value Is Nothing Then
             Dim valuesFilter As DoubleDelimitedMinMaxComparer = CType(value, DoubleDelimitedMinMaxComparer)
-            Return String.Format("{0},{1}", valuesFilter.MinimumValue.ToString(), valuesFilter.MaximumValue.ToString())
+            Return String.Format("{0},{1}", valuesFilter.MinimumValue.ToString(System.Globalization.CultureInfo.InvariantCulture), valuesFilter.MaximumValue.ToString(System.Globalization.CultureInfo.InvariantCulture))
         End If
 
         Return MyBase.ConvertTo(context, culture, value, destinationType)
