@@ -42,15 +42,15 @@ Public Class DoubleMinMaxComparerConverter
         ' Anything other than a string falls through to the base converter, which throws for types
         ' it cannot convert.
         If value IsNot Nothing AndAlso TypeOf value Is String Then
-            ' The text is split on commas only, and TryParse below uses the current culture.
+            ' The text is split on commas only, and TryParse below uses the invariant culture.
             Dim parts() As String = CStr(value).Split(","c)
             If parts.Length <> 2 Then
                 Throw New ArgumentException("Two comma separated values are expected.")
             End If
-            If Not Double.TryParse(parts(0), minimum) Then
+            If Not Double.TryParse(parts(0), NumberStyles.Float Or NumberStyles.AllowThousands, CultureInfo.InvariantCulture, minimum) Then
                 Throw New ArgumentException("The minimum value is not a number.")
             End If
-            If Not Double.TryParse(parts(1), maximum) Then
+            If Not Double.TryParse(parts(1), NumberStyles.Float Or NumberStyles.AllowThousands, CultureInfo.InvariantCulture, maximum) Then
                 Throw New ArgumentException("The maximum value is not a number.")
             End If
             ' Reversed limits are swapped, so "10, 2" gives minimum 2 and maximum 10.
@@ -71,7 +71,7 @@ Public Class DoubleMinMaxComparerConverter
                 Dim comparer As DoubleMinMaxComparer = CType(value, DoubleMinMaxComparer)
                 ' Writes "min, max", the same shape ConvertFrom reads. TryParse accepts the
                 ' leading space.
-                Return String.Format("{0}, {1}", comparer.MinimumValue.ToString(), comparer.MaximumValue.ToString())
+                Return String.Format(CultureInfo.InvariantCulture, "{0}, {1}", comparer.MinimumValue.ToString(CultureInfo.InvariantCulture), comparer.MaximumValue.ToString(CultureInfo.InvariantCulture))
             End If
         End If
         Return MyBase.ConvertTo(context, culture, value, destinationType)
