@@ -44,7 +44,7 @@ Public Class IntegerTextBox
         ' Text that does not parse, such as a lone sign, skips the range test. With limits 0 to
         ' 100, typing 5 after 10 gives 105 and is refused.
         If Integer.TryParse(newText, intNewText) Then
-            If intNewText < m_MinimumValue Then
+            If intNewText < m_MinimumValue AndAlso intNewText < 0 Then
                 e.Handled = True
             End If
 
