@@ -306,9 +306,8 @@ Namespace Common.BindingComponents
       ' If the text is not a number, or is outside the limits, the last accepted text comes back
       ' and Cancel keeps the focus here.
       If IsTextChanged(Me.Text) Then
-        Dim tempValue As Double = ParsedValue(Me.Text)
-        ' The limits are checked against the number as typed, in the displayed units, before it is
-        ' converted to base units.
+        Dim tempValue As Double = ConvertToBase(ParsedValue(Me.Text))
+        ' The limits are checked against the number after it is converted to base units.
         If (tempValue >= MinimumValue AndAlso tempValue <= MaximumValue) Then
           ' Remembered so that a later rejected entry can be reverted to it.
           last_text_change = Text
@@ -438,6 +437,7 @@ Namespace Common.BindingComponents
         End Get
         Set(ByVal value As Double)
           MyBase.Item(index) = value
+          owner.Items_(index) = owner.ValueToString(owner.ConvertFromBase(value))
         End Set
       End Property
     End Class
@@ -450,7 +450,9 @@ Namespace Common.BindingComponents
       MyBase.OnSelectedIndexChanged(e)
       ' The selected index is used directly on m_items, which relies on both lists staying in
       ' step.
-      Value = m_items(Me.SelectedIndex)
+      If Me.SelectedIndex >= 0 Then
+        Value = m_items(Me.SelectedIndex)
+      End If
     End Sub
 
   End Class
