@@ -21,7 +21,7 @@ Public Class UnitNumericDisplayDelimitedTextboxDesigner
                 lines.Add(New SnapLine(SnapLineType.Left, myControl.NumericTextBox.Left, SnapLinePriority.Medium))
 
                 ' Snap Line 2:
-                lines.Add(New SnapLine(SnapLineType.Left, myControl.NumericTextBox.Right, SnapLinePriority.Medium))
+                lines.Add(New SnapLine(SnapLineType.Right, myControl.NumericTextBox.Right, SnapLinePriority.Medium))
 
                 ' Snap Line 3:
                 lines.Add(New SnapLine(SnapLineType.Top, myControl.NumericTextBox.Top, SnapLinePriority.Medium))
