@@ -92,7 +92,6 @@ Namespace DBAdmin.Calculators
 
         Private Sub SetUnits(converter As UnitConverter, ParamArray textboxes() As CalteNor.Common.BindingComponents.UnitNumericDisplayTextbox)
             For Each textbox In textboxes
-                ' A converter is taken only while the box shows base units.
                 textbox.DisplayBaseUnits = True
                 textbox.Units = CType(converter.Clone(), UnitConverter)
                 mvcUnitConvertersAndUnitNumericDisplayTextboxes.Add(textbox)

@@ -121,7 +121,6 @@ Partial Public Class DrillForm2
                            MastWidthTextbox, MastPivotOffsetTextbox, MastRockDrillLengthTextbox, RodLengthTextbox, NeutralPivotOffsetDistanceTextbox}
         itBaseOrTargetColl = New List(Of IBaseOrTargetUnit)
         For Each box In lengthBoxes
-            ' A converter is taken only while the box shows base units.
             box.DisplayBaseUnits = True
             box.Units = New LengthConverter(Length.Unit.Meter, Length.Unit.Foot)
             box.DisplayBaseUnits = _displayBaseUnits

@@ -244,9 +244,9 @@ Partial Public Class UnitNumericDisplayTextbox
       Return NumericTextBox.Units
     End Get
     Set(ByVal Value As UnitConverter)
-      ' A non-null converter is accepted only while DisplayBaseUnits is True; otherwise this
+      ' A null converter is accepted only while DisplayBaseUnits is True; otherwise this
       ' throws.
-      If Value IsNot Nothing Then
+      If Value Is Nothing Then
         If Not DisplayBaseUnits Then
           Throw New Exception("Units cannot be nothing except when displaying base units")
         End If
