@@ -20,7 +20,7 @@ Namespace Common.BindingComponents
                 If utb IsNot Nothing Then
                     If utb.NumericTextBox IsNot Nothing Then
                         lines.Add(New SnapLine(SnapLineType.Left, utb.NumericTextBox.Left, SnapLinePriority.Medium))
-                        lines.Add(New SnapLine(SnapLineType.Left, utb.NumericTextBox.Right, SnapLinePriority.Medium))
+                        lines.Add(New SnapLine(SnapLineType.Right, utb.NumericTextBox.Right, SnapLinePriority.Medium))
                         lines.Add(New SnapLine(SnapLineType.Top, utb.NumericTextBox.Top, SnapLinePriority.Medium))
                         ' The baseline snap line sits 5 pixels above the inner text box's bottom
                         ' edge, not at the outer control's bottom.
