@@ -64,7 +64,7 @@ Public Class CustomArrowStylePickerButton
     ''' Raises only the general event, because the whole style was replaced.
     ''' </summary>
     Public Sub OnSelectedArrowLineStyleChanged()
-        Me.Image = Me.SelectedColorImage()
+        Me.UpdatePreviewImage()
         RaiseEvent SelectedArrowStyleChanged(Me, New EventArgs())
         Me.SetupControl()
     End Sub
@@ -97,7 +97,7 @@ Public Class CustomArrowStylePickerButton
         End Get
 		Set(ByVal value As Integer)
             Me._ColorIndicatorPadding = value
-            Me.Image = Me.SelectedColorImage()
+            Me.UpdatePreviewImage()
         End Set
 	End Property
 
@@ -232,7 +232,7 @@ Public Class CustomArrowStylePickerButton
 		End Get
 		Set(ByVal value As Size)
             MyBase.Size = value
-            Me.Image = Me.SelectedColorImage()
+            Me.UpdatePreviewImage()
         End Set
 	End Property
 
@@ -242,7 +242,7 @@ Public Class CustomArrowStylePickerButton
 		End Get
 		Set(ByVal value As Integer)
             MyBase.Width = value
-            Me.Image = Me.SelectedColorImage()
+            Me.UpdatePreviewImage()
         End Set
 	End Property
 
@@ -252,7 +252,7 @@ Public Class CustomArrowStylePickerButton
 		End Get
 		Set(ByVal value As Integer)
             MyBase.Height = value
-            Me.Image = Me.SelectedColorImage()
+            Me.UpdatePreviewImage()
         End Set
 	End Property
 
@@ -267,8 +267,17 @@ Public Class CustomArrowStylePickerButton
         End Set
 	End Property
 
-    Public Sub SetupControl()
+    ''' <summary>
+    ''' Replaces the preview image and disposes the one it replaces.
+    ''' </summary>
+    Private Sub UpdatePreviewImage()
+        Dim oldImage As Image = Me.Image
         Me.Image = Me.SelectedColorImage()
+        If oldImage IsNot Nothing Then oldImage.Dispose()
+    End Sub
+
+    Public Sub SetupControl()
+        Me.UpdatePreviewImage()
         ' The whole drop-down is rebuilt on every change, so each item is recreated with the
         ' current selection. The handlers below attach only to the new items.
         MyBase.SubItems.Clear()
@@ -359,19 +368,20 @@ Public Class CustomArrowStylePickerButton
         If imageHeight <= 0 Then Return Nothing
         If imageWidth <= 0 Then Return Nothing
         Dim bmp As New Bitmap(imageWidth, imageHeight)
-        Dim canvas As Graphics = Graphics.FromImage(bmp)
-        Using linePen As New Pen(Me.SelectedArrowLineStyle.LineStyle.Color, Me.SelectedArrowLineStyle.LineStyle.Thickness) With {
-                    .DashStyle = Me.SelectedArrowLineStyle.LineStyle.DashStyle,
-                    .EndCap = Me.SelectedArrowLineStyle.EndCap,
-                    .StartCap = Me.SelectedArrowLineStyle.StartCap
-        }
-            ' The line is drawn along the vertical centre and inset by its thickness at both ends.
-            ' Example: thickness 3 in an 82x20 bitmap draws from x=3 to x=79 at y=10.
-            canvas.DrawLine(linePen,
-                          Me.SelectedArrowLineStyle.LineStyle.Thickness,
-                          CSng(imageHeight / 2), imageWidth - Me.SelectedArrowLineStyle.LineStyle.Thickness,
-                          CSng(imageHeight / 2))
+        Using canvas As Graphics = Graphics.FromImage(bmp)
+            Using linePen As New Pen(Me.SelectedArrowLineStyle.LineStyle.Color, Me.SelectedArrowLineStyle.LineStyle.Thickness) With {
+                        .DashStyle = Me.SelectedArrowLineStyle.LineStyle.DashStyle,
+                        .EndCap = Me.SelectedArrowLineStyle.EndCap,
+                        .StartCap = Me.SelectedArrowLineStyle.StartCap
+            }
+                ' The line is drawn along the vertical centre and inset by its thickness at both ends.
+                ' Example: thickness 3 in an 82x20 bitmap draws from x=3 to x=79 at y=10.
+                canvas.DrawLine(linePen,
+                              Me.SelectedArrowLineStyle.LineStyle.Thickness,
+                              CSng(imageHeight / 2), imageWidth - Me.SelectedArrowLineStyle.LineStyle.Thickness,
+                              CSng(imageHeight / 2))
 
+            End Using
         End Using
         Return bmp
     End Function
