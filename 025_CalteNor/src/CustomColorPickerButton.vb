@@ -226,16 +226,19 @@ Public Class CustomColorPickerButton
         ' When the width is zero or less, the previous image stays.
         If num > 0 Then
             Dim img As New Bitmap(num, imageHeight)
-            Dim g As Graphics = Graphics.FromImage(img)
-            If _SelectedColor.A = 0 Then
-                g.DrawRectangle(New Pen(Color.Black), 0, 0, (num - 1), (imageHeight - 1))
-            Else
-                ' The fill is inset by one pixel so the black frame drawn next stays visible
-                ' around it.
-                g.FillRectangle(New SolidBrush(Me._SelectedColor), 1, 1, (num - 2), (imageHeight - 2))
-                g.DrawRectangle(New Pen(Color.Black), 0, 0, (num - 1), (imageHeight - 1))
-            End If
+            Using g As Graphics = Graphics.FromImage(img), p As New Pen(Color.Black), br As New SolidBrush(Me._SelectedColor)
+                If _SelectedColor.A = 0 Then
+                    g.DrawRectangle(p, 0, 0, (num - 1), (imageHeight - 1))
+                Else
+                    ' The fill is inset by one pixel so the black frame drawn next stays visible
+                    ' around it.
+                    g.FillRectangle(br, 1, 1, (num - 2), (imageHeight - 2))
+                    g.DrawRectangle(p, 0, 0, (num - 1), (imageHeight - 1))
+                End If
+            End Using
+            Dim oldImage As Image = MyBase.Image
             MyBase.Image = img
+            If oldImage IsNot Nothing Then oldImage.Dispose()
         End If
     End Sub
 
