@@ -73,6 +73,8 @@ Public Class CustomColorPickerButtonItem
             border_g.FillRectangle(b, New Rectangle(0, 12, w, 5))
         End Using
 
+        border_g.Dispose()
+        base_image.Dispose()
         Return bm
     End Function
 
