@@ -18,14 +18,14 @@ Public Class CustomFillStylePickerButton
     ''' rebuilt so its items start from the new colour.
     ''' </summary>
     Public Sub OnSelectedBackgroundColorChanged()
-        Me.Image = Me.SelectedColorImage()
+        Me.UpdateSelectionImage()
         RaiseEvent SelectedBackgroundColorChanged(Me, New EventArgs)
         RaiseEvent SelectedFillStyleChanged(Me, New EventArgs)
         Me.SetupControl()
     End Sub
 
     Public Sub OnSelectedLineStyleChanged()
-        Me.Image = Me.SelectedColorImage()
+        Me.UpdateSelectionImage()
         RaiseEvent SelectedFillStyleChanged(Me, New EventArgs)
         Me.SetupControl()
     End Sub
@@ -61,7 +61,7 @@ Public Class CustomFillStylePickerButton
         End Get
         Set(value As Integer)
             Me._colorIndicatorPadding = value
-            Me.Image = Me.SelectedColorImage()
+            Me.UpdateSelectionImage()
         End Set
     End Property
 
@@ -174,24 +174,33 @@ Public Class CustomFillStylePickerButton
             ' sides. For example, width 60, height 24 and padding 3 give a 40 x 18 swatch.
             Dim imageWidth As Integer = Me.Size.Width - 12 - ((2 * ColorIndicatorPadding) + 2)
             Dim imageHeight As Integer = Me.Size.Height - (2 * ColorIndicatorPadding)
-            ' A control too small for the padding gets no image at all rather than a negative
-            ' size.
-            If imageHeight >= 0 AndAlso imageWidth >= 0 Then
+            ' A control too small for the padding gets no image at all rather than a zero or
+            ' negative size.
+            If imageHeight > 0 AndAlso imageWidth > 0 Then
                 bm = New Bitmap(imageWidth, imageHeight)
-                Dim gr As Graphics = Graphics.FromImage(bm)
+                Using gr As Graphics = Graphics.FromImage(bm), outline As New Pen(Color.Black)
 
-                ' Alpha 0 means "no colour", so only the outline is drawn.
-                If Me.SelectedBackgroundColor.A = 0 Then
-                    gr.DrawRectangle(New Pen(Color.Black), 0, 0, imageWidth - 1, imageHeight - 1)
-                Else
-                    gr.FillRectangle(New SolidBrush(Me.SelectedBackgroundColor), 1, 1, imageWidth - 2, imageHeight - 2)
-                    gr.DrawRectangle(New Pen(Color.Black), 0, 0, imageWidth - 1, imageHeight - 1)
-                End If
+                    ' Alpha 0 means "no colour", so only the outline is drawn.
+                    If Me.SelectedBackgroundColor.A = 0 Then
+                        gr.DrawRectangle(outline, 0, 0, imageWidth - 1, imageHeight - 1)
+                    Else
+                        Using fill As New SolidBrush(Me.SelectedBackgroundColor)
+                            gr.FillRectangle(fill, 1, 1, imageWidth - 2, imageHeight - 2)
+                        End Using
+                        gr.DrawRectangle(outline, 0, 0, imageWidth - 1, imageHeight - 1)
+                    End If
+                End Using
                 Return bm
             End If
         End If
         Return Nothing
     End Function
+
+    Private Sub UpdateSelectionImage()
+        Dim oldImage As Image = Me.Image
+        Me.Image = Me.SelectedColorImage()
+        If oldImage IsNot Nothing Then oldImage.Dispose()
+    End Sub
 
     ''' <summary>
     ''' These Shadows setters redraw the swatch only when called through this type. Resizing through
@@ -203,7 +212,7 @@ Public Class CustomFillStylePickerButton
         End Get
         Set(value As Size)
             MyBase.Size = value
-            Me.Image = Me.SelectedColorImage()
+            Me.UpdateSelectionImage()
         End Set
     End Property
 
@@ -213,7 +222,7 @@ Public Class CustomFillStylePickerButton
         End Get
         Set(value As Integer)
             MyBase.Width = value
-            Me.Image = Me.SelectedColorImage()
+            Me.UpdateSelectionImage()
         End Set
     End Property
 
@@ -223,7 +232,7 @@ Public Class CustomFillStylePickerButton
         End Get
         Set(value As Integer)
             MyBase.Height = value
-            Me.Image = Me.SelectedColorImage()
+            Me.UpdateSelectionImage()
         End Set
     End Property
 
