@@ -346,6 +346,7 @@ Public Class CustomLineStyleDropDown
             Using black_pen As New Pen(System.Drawing.Brushes.Black)
                 .DrawRectangle(black_pen, New Rectangle(9, 9, 6, 6))
             End Using
+            .Dispose()
         End With
 
         Return square_image
