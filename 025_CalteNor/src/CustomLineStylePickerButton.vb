@@ -25,7 +25,6 @@ Imports System.ComponentModel
 
 
     Public Sub OnSelectedColorChanged()
-        Me.Image = SelectedColorImage()
         RaiseEvent SelectedColorChanged(Me, New System.EventArgs)
         RaiseEvent SelectedLineStyleChanged(Me, New System.EventArgs)
         UpdateSelectionImage()
@@ -47,7 +46,6 @@ Imports System.ComponentModel
     ''' Of the change methods, only this one raises PropertyChanged.
     ''' </summary>
     Public Sub OnSelectedLineStyleChanged()
-        Me.Image = SelectedColorImage()
         RaiseEvent SelectedLineStyleChanged(Me, New System.EventArgs)
         UpdateSelectionImage()
         NotifyPropertyChanged(PI_LINESTYLE)
@@ -148,6 +146,7 @@ Imports System.ComponentModel
             ' dotted style.
             If mSelectedLineStyle Is Nothing Then
                 mSelectedLineStyle = New LineStyle2() With {.Color = System.Drawing.Color.Blue, .Thickness = 2, .DashStyle = Drawing.Drawing2D.DashStyle.Dot}
+                AddHandler mSelectedLineStyle.PropertyChanged, AddressOf mlinestyle_changed
             End If
 
             Return mSelectedLineStyle
@@ -158,6 +157,7 @@ Imports System.ComponentModel
                 Return
             End If
 
+            If mSelectedLineStyle IsNot Nothing Then RemoveHandler mSelectedLineStyle.PropertyChanged, AddressOf mlinestyle_changed
             mSelectedLineStyle = value
             ' Subscribing here lets edits made directly on the LineStyle2 object refresh the
             ' preview and raise the change events.
@@ -275,7 +275,7 @@ Imports System.ComponentModel
         End Get
         Set(ByVal value As Size)
             MyBase.Size = value
-            Me.Image = SelectedColorImage()
+            UpdateSelectionImage()
         End Set
     End Property
 
@@ -285,7 +285,7 @@ Imports System.ComponentModel
         End Get
         Set(ByVal value As Integer)
             MyBase.Width = value
-            Me.Image = SelectedColorImage()
+            UpdateSelectionImage()
         End Set
     End Property
 
@@ -295,7 +295,7 @@ Imports System.ComponentModel
         End Get
         Set(ByVal value As Integer)
             MyBase.Height = value
-            Me.Image = SelectedColorImage()
+            UpdateSelectionImage()
         End Set
     End Property
 
@@ -319,13 +319,16 @@ Imports System.ComponentModel
     End Sub
 
     Public Sub UpdateSelectionImage()
+        Dim oldImage As System.Drawing.Image = Me.Image
         Me.Image = SelectedColorImage()
+        If oldImage IsNot Nothing Then oldImage.Dispose()
     End Sub
 
     Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
         ' Space on key down builds the menu and remembers the press. The matching key up then
         ' opens it through PerformClick.
         If e.KeyCode <> Keys.Space Then
+            MyBase.OnKeyDown(e)
             Return
         End If
 
@@ -344,6 +347,7 @@ Imports System.ComponentModel
 
     Protected Overrides Sub OnKeyUp(ByVal e As KeyEventArgs)
         If (e.KeyCode <> Keys.Space) Then
+            MyBase.OnKeyUp(e)
             Return
         End If
 
@@ -362,6 +366,7 @@ Imports System.ComponentModel
     End Sub
 
     Protected Overrides Sub OnClick(ByVal e As System.EventArgs)
+        MyBase.OnClick(e)
 
         Dim dropDownLocation As Point
         Dim owner As Control
@@ -494,6 +499,7 @@ Imports System.ComponentModel
             ' a 20 pixel high image draws at y = 10.
             g.DrawLine(linePen, 0, CSng(imageHeight / 2), imageWidth, CSng(imageHeight / 2))
         End Using
+        g.Dispose()
 
         Return bmp
 
