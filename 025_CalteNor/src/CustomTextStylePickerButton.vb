@@ -237,7 +237,9 @@ Imports System.ComponentModel
         Dim resultImage As Bitmap = My.Resources.font_selected_color_16x16
         ' The colour strip starts 4 pixels above the computed height, at y = 12 in the 60×24
         ' example, and is drawn in the current text colour.
-        Graphics.FromImage(resultImage).FillRectangle(New SolidBrush(SelectedTextStyle.TextColor), 0, actualImageHeight - 4, actualImageWidth, actualImageHeight)
+        Using imageGraphics As Graphics = Graphics.FromImage(resultImage), textBrush As New SolidBrush(SelectedTextStyle.TextColor)
+            imageGraphics.FillRectangle(textBrush, 0, actualImageHeight - 4, actualImageWidth, actualImageHeight)
+        End Using
 
         Return resultImage
     End Function
