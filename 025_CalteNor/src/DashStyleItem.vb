@@ -55,6 +55,7 @@ Public Class DashStyleItem
             ' For 190x20 the line runs from x=1 to x=188 at y=10.
             gr.DrawLine(pen, 1, height \ 2, width - 2, height \ 2)
         End Using
+        gr.Dispose()
 
         Return bm
     End Function
