@@ -296,6 +296,7 @@ Public Class DelimitedDoubleUnitInput
             If p_display_unit_selector = value Then Return
             p_display_unit_selector = value
             DropDownButton.Visible = p_display_unit_selector
+            AdjustUnitsPanelWidth()
             OnPropertyChanged(PI_UNIT_SELECTION_ENABLED)
         End Set
     End Property
@@ -556,6 +557,7 @@ Public Class DelimitedDoubleUnitInput
         Dim sl As New List(Of String)()
         If Me.DisplayValues Is Nothing OrElse Me.DisplayValues.Count = 0 Then
             input_textbox.Clear()
+            Me.value_previously_input = Nothing
             Return
         End If
 
@@ -566,6 +568,7 @@ Public Class DelimitedDoubleUnitInput
 
         ' Values are joined with the delimiter plus a space, for example "1; 2.5; 3".
         input_textbox.Text = String.Join(String.Format("{0} ", Me.Delimiter), sl.ToArray()).ToString()
+        Me.value_previously_input = input_textbox.Text
 
     End Sub
 
@@ -737,6 +740,7 @@ Public Class DelimitedDoubleUnitInput
             ' Goes through the BaseValues setter, so the list is sorted, filtered and reported.
             Me.BaseValues = CType(res, List(Of Double))
         End If
+        form.Dispose()
     End Sub
 #End Region
 

@@ -88,6 +88,25 @@ Namespace CalteNor
         End Sub
 
         <Fact>
+        Public Sub ListInputTakesTypedValuesAgainAfterItsValuesWereSet()
+            ' As the ring-set window's burdens.
+            Dim input As New DelimitedDoubleUnitInput() With {.Delimiter = ";"c, .MaxBaseValue = Double.PositiveInfinity}
+            Using form = Host(input)
+                input.BaseValues = New List(Of Double) From {5.0}
+                Dim box = InputBox(input)
+                box.Text = "1; 2"
+                form.ValidateChildren()
+                Assert.Equal({1.0, 2.0}, input.BaseValues)
+
+                ' Set by the program, then the earlier values typed again.
+                input.BaseValues = New List(Of Double) From {3.0}
+                box.Text = "1; 2"
+                form.ValidateChildren()
+                Assert.Equal({1.0, 2.0}, input.BaseValues)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub ColumnShowsTheUnitPickedForItWhileTheGridIsColumnSpecific()
             Dim column As New GridColumnDoubleWithUnits("Length") With {
                 .UnitConverter = New LengthConverter(LengthConverter.IDX_m, LengthConverter.IDX_m),
