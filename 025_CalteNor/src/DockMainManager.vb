@@ -440,8 +440,11 @@ Public Class DockMainManager
                 ' This flag makes OnBarStateChanged skip the minimum-size reset while the base
                 ' class restores bars, so saved sizes are kept.
                 Me._inLayoutDefinitionSet = True
-                MyBase.LayoutDefinition = value
-                Me._inLayoutDefinitionSet = False
+                Try
+                    MyBase.LayoutDefinition = value
+                Finally
+                    Me._inLayoutDefinitionSet = False
+                End Try
                 ' After loading, each item's remembered side is refreshed from the bar it ended up
                 ' in.
                 If (MyBase.Bars IsNot Nothing) Then
