@@ -276,7 +276,7 @@ Partial Public Class DoubleUnitInput3
 
     Public Const DEFAULT_INITIAL_VALUE As Double = Double.NaN
     Public Const PI_INITIAL_VALUE As String = "InitialValue"
-    Protected _initialValue As Double
+    Protected _initialValue As Double = DEFAULT_INITIAL_VALUE
     ''' <summary>
     ''' Sets the initial value of the control, the control is valid
     ''' if the value is not changed by the user
@@ -939,9 +939,9 @@ Partial Public Class DoubleUnitInput3
                 ' PostPreventativeEndorsement is evaluated first, so its message box can appear
                 ' before the difference check. An entry equal to the current display value within
                 ' tolerance is not committed.
-                If (PostPreventativeEndorsement(tempValue) AndAlso
-                      Not DoubleEquals(enteredValue, oldValue, DBL_CONVERTER_ERROR)) OrElse
-                      Double.IsNaN(oldValue) Then
+                If PostPreventativeEndorsement(tempValue) AndAlso
+                      (Not DoubleEquals(enteredValue, oldValue, DBL_CONVERTER_ERROR) OrElse
+                      Double.IsNaN(oldValue)) Then
                     BaseValue = tempValue
                 End If
             Else
@@ -1171,7 +1171,7 @@ Partial Public Class DoubleUnitInput3
 
         'This adjustment allows faster determination of change without comparing double values, especially for 
         'double that can be NaN
-        isValueChanged = BaseValue <> _initialValue
+        isValueChanged = Not (BaseValue = _initialValue OrElse (Double.IsNaN(BaseValue) AndAlso Double.IsNaN(_initialValue)))
 
         ' isValueChanged above is an exact comparison, so an initial value that was clamped counts
         ' as changed. The highlight applies when the box shows empty, or when the value is

@@ -88,6 +88,21 @@ Namespace CalteNor
         End Sub
 
         <Fact>
+        Public Sub UnitInputKeepsItsEmptyValueWhenItsCheckRefusesTheEntry()
+            ' As the break control checks a new overlap.
+            Dim input As New DoubleUnitInput3() With {
+                .PreventativeEndorse = Function(v) New Global.UUBase.Common.String.Message("Too large", Global.UUBase.Common.String.Message.MessageType.Blocking)}
+            Using form = Host(input)
+                input.UnitConverter = New LengthConverter(LengthConverter.IDX_m, LengthConverter.IDX_m)
+                input.BaseValue = Double.NaN
+                Aegis.ModalDialogs.Answer(Function(f) f.GetType().Name = "MessageBoxForm", Sub(message) message.Close())
+                InputBox(input).Text = "2"
+                form.ValidateChildren()
+                Assert.True(Double.IsNaN(input.BaseValue))
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub ListInputTakesTypedValuesAgainAfterItsValuesWereSet()
             ' As the ring-set window's burdens.
             Dim input As New DelimitedDoubleUnitInput() With {.Delimiter = ";"c, .MaxBaseValue = Double.PositiveInfinity}
