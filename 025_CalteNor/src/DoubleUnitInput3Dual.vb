@@ -41,6 +41,7 @@ Public Class DoubleUnitInput3Dual
 
     Public Property DefaultBaseValue As Double
         Get
+            If _swappableValue Is Nothing Then Return Double.NaN
             Return _swappableValue.DefaultValue
         End Get
         Set(value As Double)
@@ -64,6 +65,7 @@ Public Class DoubleUnitInput3Dual
 #Region "Alternate Base Value"
     Public Property AlternateBaseValue As Double
         Get
+            If _swappableValue Is Nothing Then Return Double.NaN
             Return _swappableValue.AlternateValue
         End Get
         Set(value As Double)
@@ -101,7 +103,7 @@ Public Class DoubleUnitInput3Dual
                 If _useAlternateValue <> value Then
                     _useAlternateValue = value
                     ' Keeps the stored object's selection in step with the control.
-                    _swappableValue.UseAlternateValue = _useAlternateValue
+                    If _swappableValue IsNot Nothing Then _swappableValue.UseAlternateValue = _useAlternateValue
                     ' The button shows as checked while the default value is in use.
                     Me.PushButton.Checked = Not Me.UseAlternateValue
                     'First set the base value to blank
