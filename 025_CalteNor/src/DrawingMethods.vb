@@ -47,8 +47,9 @@ Public Class DrawingMethods
                 graphics.FillRectangle(gradient, vertical_band)
             End Using
             vertical_band.Offset(bounds.Width + size, 0)
-            Dim gradient2 As New Drawing2D.LinearGradientBrush(vertical_band, shadowColor, Color.Transparent, Drawing2D.LinearGradientMode.Horizontal)
-            graphics.FillRectangle(gradient2, vertical_band)
+            Using gradient2 As New Drawing2D.LinearGradientBrush(vertical_band, shadowColor, Color.Transparent, Drawing2D.LinearGradientMode.Horizontal)
+                graphics.FillRectangle(gradient2, vertical_band)
+            End Using
         End If
     End Sub
 
@@ -60,16 +61,19 @@ Public Class DrawingMethods
     ''' </summary>
     Private Shared Function GenerateCornerShadowImage(size As Integer, shadowColor As Color) As Bitmap
         Dim corner As New Bitmap(size, size)
-        Dim corner_graphics As Graphics = Graphics.FromImage(corner)
+        Using corner_graphics As Graphics = Graphics.FromImage(corner)
 
-        Dim path As New Drawing2D.GraphicsPath()
-        path.AddEllipse(New Rectangle(0, 0, size * 2, size * 2))
+            Using path As New Drawing2D.GraphicsPath()
+                path.AddEllipse(New Rectangle(0, 0, size * 2, size * 2))
 
-        Dim gradient As New Drawing2D.PathGradientBrush(path)
-        gradient.CenterColor = shadowColor
-        gradient.SurroundColors = {Color.Transparent}
+                Using gradient As New Drawing2D.PathGradientBrush(path)
+                    gradient.CenterColor = shadowColor
+                    gradient.SurroundColors = {Color.Transparent}
 
-        corner_graphics.FillRectangle(gradient, New Rectangle(0, 0, size, size))
+                    corner_graphics.FillRectangle(gradient, New Rectangle(0, 0, size, size))
+                End Using
+            End Using
+        End Using
         Return corner
     End Function
 
