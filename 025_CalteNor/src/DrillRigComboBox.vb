@@ -130,6 +130,8 @@ Public Class DrillRigComboBox
 					_bindingList = New BindingList(Of DrillRigListItemObject)() From { _
 						emptyDrill _
 					}
+				Else
+					_bindingList = New BindingList(Of DrillRigListItemObject)()
 				End If
 				' Rigs are added in ID order after the empty entry, so the empty choice stays
 				' first.
