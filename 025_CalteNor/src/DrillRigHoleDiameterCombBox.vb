@@ -7,7 +7,7 @@ Public Class DrillRigHoleDiameterCombBox
         For Each diameter As DrillRigHoleDiameter In available
             Dim name As String = [String].Format(My.Resources.String_HoleDiameterFormat, diameter.HoleDiameter.ToString(), My.Resources.str_mm)
             If Not metric Then
-                name = Length.Convert(diameter.HoleDiameter, Length.unit.meter, Length.unit.feet).ToString(My.Resources.Format_Meas_diameterInch)
+                name = Length.Convert(diameter.HoleDiameter, Length.unit.millimeter, Length.unit.inch).ToString(My.Resources.Format_Meas_diameterInch)
             End If
             Dim menuItem As New DevComponents.DotNetBar.ButtonItem(name, name)
             menuItem.Tag = diameter.HoleDiameter
