@@ -243,7 +243,6 @@ Public Class EditControlAngle
         ' as an edit.
         SetText(Me.GetValue(Me._editorCell.Value))
         Me._editorValueBeforeEdit = Me.Text
-        Me.Enabled = (Not Me._editorCell.ReadOnly)
         ' The style is cast to VisualStyle to read Font and TextColor.
         If (CObj(style) IsNot Nothing) Then
             Me.Font = CType(style, VisualStyle).Font
@@ -261,6 +260,7 @@ Public Class EditControlAngle
         If readonlyObj IsNot Nothing Then
             cell.ReadOnly = readonlyObj.ReadOnlyProperties.Contains(cell.GridColumn.DataPropertyName)
         End If
+        Me.Enabled = (Not Me._editorCell.ReadOnly)
 
     End Sub
 
