@@ -17,8 +17,10 @@ Public Class EditControlPassFail
 		MyBase.InitializeContext(cell, style)
 
 		' CBool turns Nothing into False, which shows the fail icon, and throws on values it
-		' cannot convert.
-		If CBool(EditorCell.Value) Then
+		' cannot convert. A database null shows no image.
+		If IsDBNull(EditorCell.Value) Then
+			Image = Nothing
+		ElseIf CBool(EditorCell.Value) Then
 			Image = My.Resources.pass_16x16
 		Else
 			Image = My.Resources.fail_16x16
@@ -43,6 +45,12 @@ Public Class EditControlPassFailWarning
 
 	Public Overrides Sub InitializeContext(ByVal cell As GridCell, ByVal style As Style.CellVisualStyle)
 		MyBase.InitializeContext(cell, style)
+
+		If EditorCell.Value Is Nothing OrElse IsDBNull(EditorCell.Value) OrElse String.IsNullOrEmpty(EditorCell.Value.ToString()) Then
+			Image = Nothing
+			ImageSizeMode = ImageSizeMode.Centered
+			Return
+		End If
 
 		' Blows up if value is not an enumeration item
 		Dim selectedValue As AwesomeGridEnumerations.PassFailWarnEnum = CType([Enum].Parse(GetType(AwesomeGridEnumerations.PassFailWarnEnum), EditorCell.Value), AwesomeGridEnumerations.PassFailWarnEnum)
