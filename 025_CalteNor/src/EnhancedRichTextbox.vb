@@ -56,7 +56,7 @@ Public Class EnhancedRichTextbox
         Return Result
     End Function
 
-    Private Overloads Sub OnKeyUp(ByVal sender As Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Overloads Sub OnKeyUp(ByVal sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyUp
         If RichText = Rtf Then Exit Sub
 
         RaiseEvent OnTextChanging(Me, New TextChangingEventArgs With {.PreviousText = RichText, .NewText = Rtf})
