@@ -29,9 +29,11 @@ Public Class EnumerationComboBox
 
     ' Set before EnumerationType, because assigning the type rebuilds the list and reads this
     ' index for each item's text.
+    Dim rebuild_texts As Boolean = enum_type Is Me._enum_type AndAlso indexLocalizedText <> Me._int_locale_text_idx
     Me._int_locale_text_idx = indexLocalizedText
 
     Me.EnumerationType = enum_type
+    If rebuild_texts Then Me.PopulateList()
 
     ' Runs after the list is built, since selection searches the current items.
     Me.SelectedEnumValue = initial_value
