@@ -104,7 +104,7 @@ Partial Class ForceSecondUnitSelectorControl
         'btn_gns
         '
         resources.ApplyResources(Me.btn_gns, "btn_gns")
-        Me.btn_gns.AccessibleRole = System.Windows.Forms.AccessibleRole.ScrollBar
+        Me.btn_gns.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
         Me.btn_gns.ColorTable = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
         Me.btn_gns.Name = "btn_gns"
         Me.btn_gns.Style = DevComponents.DotNetBar.eDotNetBarStyle.Office2007
