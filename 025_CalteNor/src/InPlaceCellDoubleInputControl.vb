@@ -15,9 +15,11 @@ Public Class InPlaceCellDoubleInputControl
     Private _StretchBehavior As StretchBehavior
     Protected Overrides Sub OnValueChanged(e As EventArgs)
         MyBase.OnValueChanged(e)
-        ' Every change is written through to the cell at once, so EditorCell must be assigned
-        ' before the value is first set or changed.
-        Me.EditorCell.Value = MyBase.Value
+        ' Every change made while updates are not suspended is written through to the cell at
+        ' once, so EditorCell must be assigned before the value is first set or changed.
+        If Not Me.SuspendUpdate Then
+            Me.EditorCell.Value = MyBase.Value
+        End If
     End Sub
     Protected Overrides Sub OnPaintBackground(e As System.Windows.Forms.PaintEventArgs)
         ' This needs the cell assigned before the control paints.
