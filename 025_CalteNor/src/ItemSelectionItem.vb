@@ -155,17 +155,18 @@ Public Class LineCapItem
     End Sub
     Public Function LineCapImage(ByVal line_cap As LineCap, ByVal width As Integer, ByVal height As Integer) As Image
         Dim bmp As New Bitmap(width, height)
-        Dim gfx As Graphics = Graphics.FromImage(bmp)
-        Using line_pen = New Pen(Brushes.Black, 8)
-            If IsStartCap Then
-                line_pen.StartCap = line_cap
-            Else
-                line_pen.EndCap = line_cap
-            End If
+        Using gfx As Graphics = Graphics.FromImage(bmp)
+            Using line_pen = New Pen(Brushes.Black, 8)
+                If IsStartCap Then
+                    line_pen.StartCap = line_cap
+                Else
+                    line_pen.EndCap = line_cap
+                End If
 
-            ' For 190x20, the line runs from x 10 to x 180 at y 10. The 10 px margins leave room
-            ' for the 8 px pen's cap.
-            gfx.DrawLine(line_pen, 10, height \ 2, width - 10, height \ 2)
+                ' For 190x20, the line runs from x 10 to x 180 at y 10. The 10 px margins leave room
+                ' for the 8 px pen's cap.
+                gfx.DrawLine(line_pen, 10, height \ 2, width - 10, height \ 2)
+            End Using
         End Using
 
         Return bmp
