@@ -57,6 +57,8 @@ Public Class LengthControlWithUnit
             ' event.
             If Object.Equals(_unitFormatter, value) Then Return
             _unitFormatter = value
+            PrepareDecimalFormat()
+            Me.Value = If(DisplayBaseUnits, _baseValue, UnitConverter.ConvertFromBase(_baseValue))
             OnPropertyChanged(PI_UNIT_CONVERTER)
         End Set
     End Property
@@ -79,7 +81,7 @@ Public Class LengthControlWithUnit
             ' are dropped silently.
             If (Math.Abs(value - _baseValue) < 0.00001) Then Return
             _baseValue = value
-            Dim displayValue = UnitConverter.ConvertFromBase(_baseValue)
+            Dim displayValue = If(DisplayBaseUnits, _baseValue, UnitConverter.ConvertFromBase(_baseValue))
             If Math.Abs(Me.Value - displayValue) > 0.0001 Then
                 Me.Value = If(DisplayBaseUnits, _baseValue, displayValue)
             End If
@@ -118,6 +120,7 @@ Public Class LengthControlWithUnit
             If _displayTrailingZeros = value Then Return
             _displayTrailingZeros = value
             PrepareDecimalFormat()
+            OnPropertyChanged(PI_DISPLAY_TRAILING_ZEROS)
         End Set
     End Property
 
@@ -132,9 +135,9 @@ Public Class LengthControlWithUnit
     End Sub
 
     Private Sub PrepareDecimalFormat()
-        ' Builds digits plus unit, e.g. 2 digits with the target unit "m" gives "## m", or "00 m"
+        ' Builds digits plus unit, e.g. 2 digits with the target unit "m" gives "0.## m", or "0.00 m"
         ' with trailing zeros.
-        DisplayFormat = String.Format("{0} {1}", New String(If(_displayTrailingZeros, "0"c, "#"c), _displayedDigits), If(_displayBaseUnits, UnitConverter.BaseUnit, UnitConverter.TargetUnit))
+        DisplayFormat = String.Format("0{0} {1}", If(_displayedDigits > 0, "." & New String(If(_displayTrailingZeros, "0"c, "#"c), _displayedDigits), ""), If(_displayBaseUnits, UnitConverter.BaseUnit, UnitConverter.TargetUnit))
     End Sub
 
 #End Region
