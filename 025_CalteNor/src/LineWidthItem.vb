@@ -62,12 +62,13 @@ Public Class LineWidthItem
 
     Public Function CreateLineThicknessImage(ByVal weight As Double, ByVal width As Integer, ByVal height As Integer) As Image
         Dim result As Bitmap = New Bitmap(width, height)
-        Dim g As Graphics = Graphics.FromImage(result)
+        Using g As Graphics = Graphics.FromImage(result)
 
-        Using p As Pen = New Pen(Brushes.Black, CSng(weight))
-            ' The pen width is the weight in pixels, drawn across the vertical middle. A
-            ' height of 15 gives y = 7.
-            g.DrawLine(p, 1, height \ 2, width - 2, height \ 2)
+            Using p As Pen = New Pen(Brushes.Black, CSng(weight))
+                ' The pen width is the weight in pixels, drawn across the vertical middle. A
+                ' height of 15 gives y = 7.
+                g.DrawLine(p, 1, height \ 2, width - 2, height \ 2)
+            End Using
         End Using
 
         Return result
