@@ -82,6 +82,10 @@ Namespace StromaSuperGrid.CellEditor
             MyBase.InitializeContext(cell, style)
 
             Try
+                Dim previousNotify As INotifyPropertyChanged = TryCast(_ActiveObject, INotifyPropertyChanged)
+                If previousNotify IsNot Nothing Then
+                    RemoveHandler previousNotify.PropertyChanged, AddressOf ListenToCubeEdits
+                End If
                 _ActiveObject = cell.GridRow.DataItem
 
                 ' Without a row data item, no filtering, locking or change listening is set up.
@@ -93,7 +97,7 @@ Namespace StromaSuperGrid.CellEditor
                         ' List items (rows)
                         For Each listO As Object In _Data
                             ' Check if list item/row has current unit
-                            Dim rowValue As Object = CallByName(listO, _FilterProperty, vbGet)
+                            Dim rowValue As Object = If(_FilterProperty Is Nothing, Nothing, CallByName(listO, _FilterProperty, vbGet))
                             Dim activeValue As Object = If(_FilterProperty Is Nothing, Nothing, CallByName(_ActiveObject, _FilterProperty, vbGet))
                             ' Equals also matches when both values are Nothing.
                             If Equals(rowValue, activeValue) Then
