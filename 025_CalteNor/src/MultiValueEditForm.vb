@@ -149,10 +149,11 @@ Partial Public Class MultiValueEditForm
     End Sub
 
     Private Sub btn_add_Click(sender As Object, e As EventArgs) Handles btn_new_entry.Click
-        ' A new entry holds NaN as a placeholder. Double.CompareTo places NaN first, so it sorts
-        ' to the top when ascending and to the bottom when descending. On OK it is skipped unless
-        ' edited.
+        ' A new entry holds NaN, or an empty string in a string editor, as a placeholder. CompareTo
+        ' places either first, so it sorts to the top when ascending and to the bottom when
+        ' descending. On OK it is skipped unless edited.
         Dim NewValue As New DataWrapper(Double.NaN)
+        If _dataType Is GetType(String) Then NewValue.Data = String.Empty
         _DataWrappers.Add(NewValue)
         'resort the collection
         SortData()
@@ -312,10 +313,13 @@ Partial Public Class MultiValueEditForm
         If shift > 0 Then selInds.Reverse()
 
         Dim newList As New List(Of DataWrapper)
+        Dim edge As Integer = If(shift > 0, _DataWrappers.Count, -1)
         For Each selInd In selInds
             Dim dataClass = _DataWrappers(selInd)
-            ' An item at the top or bottom edge stays where it is, but it is still reselected.
-            If (selInd + shift) = _DataWrappers.Count OrElse (selInd + shift) < 0 Then
+            ' An item at the top or bottom edge, or next to a selected item that stays, stays
+            ' where it is, but it is still reselected.
+            If (selInd + shift) = edge Then
+                edge = selInd
                 newList.Add(dataClass)
                 Continue For
             End If
@@ -334,9 +338,11 @@ Partial Public Class MultiValueEditForm
     '''     Comparer function for sorting.
     ''' </summary>
     Private Function CompareValues(ByVal x As DataWrapper, ByVal y As DataWrapper) As Integer
-        ' Values that are not IComparable, such as Nothing, make this report x as smaller.
-        If Not (TypeOf (x.Data) Is IComparable AndAlso TypeOf (y.Data) Is IComparable) Then
-            Return -1
+        ' Values that are not IComparable, such as Nothing, are ordered before comparable ones.
+        Dim xComp As Boolean = TypeOf (x.Data) Is IComparable
+        Dim yComp As Boolean = TypeOf (y.Data) Is IComparable
+        If Not (xComp AndAlso yComp) Then
+            Return If(xComp, 1, If(yComp, -1, 0))
         End If
 
         If _eSortType = SortValues.ascending Then
