@@ -29,6 +29,10 @@ Partial Public Class FaddingDialogBase
                 ' once opacity reaches zero.
                 e.Cancel = True
                 Dim interval As Integer = 100
+                If MyTimer IsNot Nothing Then
+                    MyTimer.Stop()
+                    MyTimer.Dispose()
+                End If
                 MyTimer = New Timer
                 MyTimer.Interval = interval
                 AddHandler MyTimer.Tick, AddressOf MyTick_Close
