@@ -204,7 +204,9 @@ Public Class GlowControl
 						format.Alignment = StringAlignment.Center
 						format.LineAlignment = StringAlignment.Center
 
-						tempGraphics.DrawString(m_Message, Font, New SolidBrush(m_FontColor), New Rectangle(9, 9, Width - 21, Height - 21), format)
+						Using fontBrush As New SolidBrush(m_FontColor)
+							tempGraphics.DrawString(m_Message, Font, fontBrush, New Rectangle(9, 9, Width - 21, Height - 21), format)
+						End Using
 
 						pe.Graphics.DrawImage(buffer, New Rectangle(0, 0, Width, Height), 0, 0, buffer.Width, buffer.Height, GraphicsUnit.Pixel, imageAtt)
 					End Using
@@ -213,6 +215,9 @@ Public Class GlowControl
 
 		Finally
 			tempGraphics.Dispose()
+			buffer.Dispose()
+			If imageAtt IsNot Nothing Then imageAtt.Dispose()
+			If format IsNot Nothing Then format.Dispose()
 		End Try
 	End Sub
 
