@@ -202,12 +202,13 @@ Public Class NotificationControl2
 	Private Sub CalcControlSize()
 		' Needs a Parent, so the Image, Padding and Font setters that call this need the control
 		' to be parented.
-		Dim messageSize As SizeF = CreateGraphics().MeasureString(m_Message, Font)
-		If messageSize.Width > Parent.Width - 100 Then
-			Me.Width = Parent.Width - 100
-			Dim scale As Long = CLng(messageSize.Width) \ (Parent.Width - 100)
-			Me.Height = CInt(Me.Height + messageSize.Height * scale)
-		End If
+		Dim messageSize As SizeF
+		Using g As Graphics = CreateGraphics()
+			messageSize = g.MeasureString(m_Message, Font)
+			If messageSize.Width > Parent.Width - 100 Then
+				messageSize = g.MeasureString(m_Message, Font, Parent.Width - 100)
+			End If
+		End Using
 		' Rounded up so the layout box is never narrower than the measured text; 120.3 x 15.6
 		' becomes 121 x 16.
 		m_MessageSize = New Size(CInt(Math.Ceiling(messageSize.Width)), CInt(Math.Ceiling(messageSize.Height)))
@@ -258,7 +259,7 @@ Public Class NotificationControl2
 	''' <param name="pevent">Paint event arguments</param>
 	Protected Overrides Sub OnPaintBackground(pevent As PaintEventArgs)
 		Using fillBrush As New SolidBrush(Me.TextAreaBackColor)
-			pevent.Graphics.FillRectangle(fillBrush, New Rectangle(0, 0, pevent.ClipRectangle.Width, pevent.ClipRectangle.Height))
+			pevent.Graphics.FillRectangle(fillBrush, pevent.ClipRectangle)
 		End Using
 	End Sub
 
@@ -291,6 +292,7 @@ Public Class NotificationControl2
 			' With height 32 and a 20-pixel image, the image is drawn at y 6.
 			pe.Graphics.DrawImage(Me.m_Image, m_Padding.Left, CInt(Height / 2) - CInt(m_Image.Height / 2))
 		End If
+		format.Dispose()
 	End Sub
 
 	''' <summary>
