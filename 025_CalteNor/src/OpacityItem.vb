@@ -48,6 +48,16 @@ Public Class OpacityItem
         Dim transparentItem As DevComponents.DotNetBar.ButtonItem, percentTextBox As DevComponents.DotNetBar.TextBoxItem
         Dim nFormat As UUBase.Common.Math.Rounding
         ' Every change rebuilds the whole menu, so old rows must go or they would be duplicated.
+        For Each oldRow As DevComponents.DotNetBar.BaseItem In Me.SubItems
+            For Each oldChild As DevComponents.DotNetBar.BaseItem In oldRow.SubItems
+                Dim oldButton As DevComponents.DotNetBar.ButtonItem = TryCast(oldChild, DevComponents.DotNetBar.ButtonItem)
+                If oldButton IsNot Nothing AndAlso oldButton.Image IsNot Nothing Then
+                    Dim oldImage As System.Drawing.Image = oldButton.Image
+                    oldButton.Image = Nothing
+                    oldImage.Dispose()
+                End If
+            Next
+        Next
         Me.SubItems.Clear()
         nFormat = New Global.UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.Any, 1)
         Dim textBoxWidth As Integer = 50
@@ -113,9 +123,10 @@ Public Class OpacityItem
 
     Private Function GetTransparentImage(ByVal alpha As Byte, ByVal c As System.Drawing.Color, ByVal width As Integer, ByVal height As Integer) As System.Drawing.Image
         Dim img As Bitmap = New Bitmap(width, height)
-        Dim g As Graphics = Graphics.FromImage(img)
-        Using checkBrush As New SolidBrush(Color.FromArgb(alpha, c.R, c.G, c.B))
-            g.FillRectangle(checkBrush, 0, 0, width, height)
+        Using g As Graphics = Graphics.FromImage(img)
+            Using checkBrush As New SolidBrush(Color.FromArgb(alpha, c.R, c.G, c.B))
+                g.FillRectangle(checkBrush, 0, 0, width, height)
+            End Using
         End Using
         Return img
     End Function
