@@ -44,16 +44,17 @@ Public Class ProgressBarWithStatus
         End If
 
         Dim rect As Rectangle = ClientRectangle
-        Dim g As Graphics = CreateGraphics()
-        Using fore As SolidBrush = New SolidBrush(ForeColor)
-            Using sf As StringFormat = New StringFormat()
+        Using g As Graphics = CreateGraphics()
+            Using fore As SolidBrush = New SolidBrush(ForeColor)
+                Using sf As StringFormat = New StringFormat()
 
-                sf.Alignment = StringAlignment.Center
-                sf.LineAlignment = StringAlignment.Center
+                    sf.Alignment = StringAlignment.Center
+                    sf.LineAlignment = StringAlignment.Center
 
-                ' Centred both ways within the whole client rectangle, using the control's Font
-                ' and ForeColor.
-                g.DrawString(_statusText, Font, fore, rect, sf)
+                    ' Centred both ways within the whole client rectangle, using the control's Font
+                    ' and ForeColor.
+                    g.DrawString(_statusText, Font, fore, rect, sf)
+                End Using
             End Using
         End Using
     End Sub
