@@ -43,10 +43,12 @@ Partial Public Class RowUnitSelectionEditControl
 
     Private Sub UpdateDisplayUnitSelection()
         If Me.EditorCell IsNot Nothing Then
-            ' Rows that are not IDisplayDecimalsWithUnits leave UnitConverter unchanged, so it
-            ' still holds the converter of the last such row edited.
+            ' Rows that are not IDisplayDecimalsWithUnits clear UnitConverter, so no converter
+            ' from an earlier row is kept.
             If TypeOf Me.EditorCell.GridRow.DataItem Is IDisplayDecimalsWithUnits Then
                 UnitConverter = CType(Me.EditorCell.GridRow.DataItem, IDisplayDecimalsWithUnits).UnitConverter
+            Else
+                UnitConverter = Nothing
             End If
             UpdateDropDownBeVisible()
         End If
