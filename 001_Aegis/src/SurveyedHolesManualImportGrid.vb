@@ -206,6 +206,11 @@ Public Class SurveyedHolesManualImportGrid
         ' method passed must stay the same so RemoveHandler matches it.
         AddHandler AwesomeSupergrid1.SelectionChanged, AddressOf Me.HandleRowSelected
         AddHandler AwesomeSupergrid1.KeyDown, AddressOf KeyDown_CopyPaste_Handler
+        AddHandler AwesomeSupergrid1.BeginEdit, Sub(s As Object, eargs As GridEditEventArgs)
+                                                     If Control.ModifierKeys = Keys.Control Then
+                                                         eargs.Cancel = True
+                                                     End If
+                                                 End Sub
         AddHandler AwesomeSupergrid1.MouseClick, AddressOf MouseClickHandler_Click
 
         AttachBasicCellContextMenu()
@@ -674,12 +679,6 @@ Public Class SurveyedHolesManualImportGrid
     ''' cell above, Ctrl+A select all, Delete or Backspace clear.
     ''' </summary>
     Public Sub KeyDown_CopyPaste_Handler(sender As Object, e As KeyEventArgs)
-        AddHandler AwesomeSupergrid1.BeginEdit, Sub(s As Object, eargs As GridEditEventArgs)
-                                                     If Control.ModifierKeys = Keys.Control Then
-                                                         eargs.Cancel = True
-                                                     End If
-                                                 End Sub
-
         ' While a cell editor is open, keys belong to the editor and no shortcut runs.
         If AwesomeSupergrid1.ActiveEditor IsNot Nothing Then
             Exit Sub

@@ -474,7 +474,7 @@ Public Class StromaGrid
         ' columns up to index 3. A grid with 5 rows and 2 columns gains rows 5 and 6 and column 2.
         If allowableTableGrowth Then
             Dim insert_row_count As Integer = selected_cell.RowIndex + clipboard_row_array.Count
-            Dim clipboard_column_count As Integer = selected_cell.ColumnIndex + clipboard_row_array.Select(Function(x) x.Count).Max()
+            Dim clipboard_column_count As Integer = selected_cell.ColumnIndex + clipboard_row_array.Select(Function(x) x.Count).DefaultIfEmpty(0).Max()
             Dim existing_row_count As Integer = grid.Rows.Count
             Dim existing_column_count As Integer = grid.Columns.Count
             Dim last_grid_row_index As Integer = CInt(grid.Rows.Count - 1)
@@ -951,6 +951,8 @@ continue_handler:
         Return normalColor
     End Function
 
+    Private m_ctrlBeginEditAttached As Boolean
+
     ''' <summary>
     ''' This has no Handles clause, so it must be attached to a KeyDown event by the caller.
     ''' </summary>
@@ -961,11 +963,14 @@ continue_handler:
 
         ' A grid edit cannot start while Ctrl is held, so Ctrl shortcuts act on the selection
         ' instead of opening an editor.
-        AddHandler SuperGridControl1.BeginEdit, Sub(s As Object, eargs As GridEditEventArgs)
-                                                    If ModifierKeys = Keys.Control Then
-                                                        eargs.Cancel = True
-                                                    End If
-                                                End Sub
+        If Not m_ctrlBeginEditAttached Then
+            m_ctrlBeginEditAttached = True
+            AddHandler SuperGridControl1.BeginEdit, Sub(s As Object, eargs As GridEditEventArgs)
+                                                        If ModifierKeys = Keys.Control Then
+                                                            eargs.Cancel = True
+                                                        End If
+                                                    End Sub
+        End If
 
         ' Nothing is done while an editor is open, so the editor keeps its own clipboard keys.
         If GridControl.ActiveEditor IsNot Nothing Then Return
