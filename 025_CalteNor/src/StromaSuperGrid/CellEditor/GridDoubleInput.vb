@@ -94,7 +94,7 @@ Namespace StromaSuperGrid.CellEditor
 
                 ' Typed values are in display units and are stored in base units unless
                 ' ignoreBaseConvert is set.
-                d = If(Me.ignoreBaseConvert, tmp_Double, Me.unit.ConvertToBase(tmp_Double))
+                d = If(Me.ignoreBaseConvert OrElse Me.unit Is Nothing, tmp_Double, Me.unit.ConvertToBase(tmp_Double))
 
                 ' The min/max comparer's result replaces the typed value, so the limits apply to
                 ' the base-unit number.
@@ -199,7 +199,7 @@ Namespace StromaSuperGrid.CellEditor
         Public Overridable ReadOnly Property EditorFormattedValue() As String Implements IGridCellEditControl.EditorFormattedValue
             Get
                 'ignore empty inputs
-                If String.IsNullOrEmpty(Me.Text) AndAlso Me.EditorCell.Value Is Nothing Then
+                If String.IsNullOrEmpty(Me.Text) AndAlso (Me.EditorCell.Value Is Nothing OrElse Me.EditorCell.Value Is DBNull.Value) Then
                     ' Clears the inner text box as well, so it matches the empty cell.
                     If Not String.IsNullOrEmpty(tbxValue.Text) Then
                         tbxValue.Text = String.Empty
