@@ -140,6 +140,8 @@ Partial Public Class UnitSelectorColumnGrid
                 unitColumn.UnitConverter = New DensityConverter(unitColumn.UnitConverter.BaseIndex, e.UnitIndex)
             Case GetType(LinearMassDensityConverter)
                 unitColumn.UnitConverter = New LinearMassDensityConverter(unitColumn.UnitConverter.BaseIndex, e.UnitIndex)
+            Case GetType(HyperbolicPowderFactorByVolumeConverter)
+                unitColumn.UnitConverter = New HyperbolicPowderFactorByVolumeConverter(unitColumn.UnitConverter.BaseIndex, e.UnitIndex)
             Case GetType(PercentConverter)
                 unitColumn.UnitConverter = New PercentConverter(unitColumn.UnitConverter.BaseIndex, e.UnitIndex)
             Case GetType(PowderFactorConverter)
@@ -164,6 +166,8 @@ Partial Public Class UnitSelectorColumnGrid
                 unitColumn.UnitConverter = New WeightConverter(unitColumn.UnitConverter.BaseIndex, e.UnitIndex)
             Case GetType(WeightEnergyConverter)
                 unitColumn.UnitConverter = New WeightEnergyConverter(unitColumn.UnitConverter.BaseIndex, e.UnitIndex)
+            Case GetType(HyperbolicEnergyFactorByMassConverter)
+                unitColumn.UnitConverter = New HyperbolicEnergyFactorByMassConverter(unitColumn.UnitConverter.BaseIndex, e.UnitIndex)
             Case GetType(AngleConventionConverter)
                 unitColumn.UnitConverter = New AngleConventionConverter(unitColumn.UnitConverter.BaseIndex, e.UnitIndex)
 
