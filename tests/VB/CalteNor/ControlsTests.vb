@@ -88,6 +88,40 @@ Namespace CalteNor
         End Sub
 
         <Fact>
+        Public Sub UnitInputKeepsItsEmptyValueWhenItsCheckRefusesTheEntry()
+            ' As the break control checks a new overlap.
+            Dim input As New DoubleUnitInput3() With {
+                .PreventativeEndorse = Function(v) New Global.UUBase.Common.String.Message("Too large", Global.UUBase.Common.String.Message.MessageType.Blocking)}
+            Using form = Host(input)
+                input.UnitConverter = New LengthConverter(LengthConverter.IDX_m, LengthConverter.IDX_m)
+                input.BaseValue = Double.NaN
+                Aegis.ModalDialogs.Answer(Function(f) f.GetType().Name = "MessageBoxForm", Sub(message) message.Close())
+                InputBox(input).Text = "2"
+                form.ValidateChildren()
+                Assert.True(Double.IsNaN(input.BaseValue))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ListInputTakesTypedValuesAgainAfterItsValuesWereSet()
+            ' As the ring-set window's burdens.
+            Dim input As New DelimitedDoubleUnitInput() With {.Delimiter = ";"c, .MaxBaseValue = Double.PositiveInfinity}
+            Using form = Host(input)
+                input.BaseValues = New List(Of Double) From {5.0}
+                Dim box = InputBox(input)
+                box.Text = "1; 2"
+                form.ValidateChildren()
+                Assert.Equal({1.0, 2.0}, input.BaseValues)
+
+                ' Set by the program, then the earlier values typed again.
+                input.BaseValues = New List(Of Double) From {3.0}
+                box.Text = "1; 2"
+                form.ValidateChildren()
+                Assert.Equal({1.0, 2.0}, input.BaseValues)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub ColumnShowsTheUnitPickedForItWhileTheGridIsColumnSpecific()
             Dim column As New GridColumnDoubleWithUnits("Length") With {
                 .UnitConverter = New LengthConverter(LengthConverter.IDX_m, LengthConverter.IDX_m),
