@@ -139,25 +139,15 @@ Public MustInherit Class CADEntity
     ''' disposed. _blockName is kept, but a new one is drawn on the next build.
     ''' </summary>
     Friend Sub disposeDevDeptEntity(viewport As CADViewportWithOverlay) Implements ILocalCADEntity.disposeDevDeptEntity
-        If _blockNameSliced IsNot Nothing Then
-            viewport.Blocks.Remove(_blockNameSliced)
-        End If
+        disposeSliced(viewport)
 
         If _blockName IsNot Nothing Then
             viewport.Blocks.Remove(_blockName)
         End If
 
-        If _EntitiesSliced IsNot Nothing Then
-            _EntitiesSliced.Entities.Clear()
-            _EntitiesSliced.Dispose()
-        End If
         If _Entities2 IsNot Nothing Then
             _Entities2.Entities.Clear()
             _Entities2.Dispose()
-        End If
-        If _blockRefSliced IsNot Nothing Then
-            _blockRefSliced.Dispose()
-            _blockRefSliced = Nothing
         End If
 
         If _blockRef IsNot Nothing Then
@@ -169,6 +159,24 @@ Public MustInherit Class CADEntity
 
         _entities = Nothing
         _Entities2 = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Removes the sliced block definition from the viewport and disposes the sliced block and its
+    ''' reference.
+    ''' </summary>
+    Private Sub disposeSliced(viewport As CADViewportWithOverlay)
+        If _blockNameSliced IsNot Nothing Then
+            viewport.Blocks.Remove(_blockNameSliced)
+        End If
+        If _EntitiesSliced IsNot Nothing Then
+            _EntitiesSliced.Entities.Clear()
+            _EntitiesSliced.Dispose()
+        End If
+        If _blockRefSliced IsNot Nothing Then
+            _blockRefSliced.Dispose()
+            _blockRefSliced = Nothing
+        End If
     End Sub
 
     Public Overridable Property Visible As Boolean Implements ICADEntity.Visible
@@ -443,16 +451,7 @@ Public MustInherit Class CADEntity
             viewport.Entities.Remove(_blockRefSliced)
         End If
 
-        If _blockNameSliced IsNot Nothing Then
-            viewport.Blocks.Remove(_blockNameSliced)
-        End If
-        If _EntitiesSliced IsNot Nothing Then
-            _EntitiesSliced.Entities.Clear()
-            _EntitiesSliced.Dispose()
-        End If
-        If _blockRefSliced IsNot Nothing Then
-            _blockRefSliced.Dispose()
-        End If
+        disposeSliced(viewport)
 
         ' Every call builds a fresh sliced block under a new name, so a changed working plane is
         ' always redrawn.
