@@ -83,7 +83,7 @@ Public Class LengthControlWithUnit
             _baseValue = value
             Dim displayValue = If(DisplayBaseUnits, _baseValue, UnitConverter.ConvertFromBase(_baseValue))
             If Math.Abs(Me.Value - displayValue) > 0.0001 Then
-                Me.Value = If(DisplayBaseUnits, _baseValue, displayValue)
+                Me.Value = displayValue
             End If
             OnPropertyChanged(PI_BASE_VALUE)
             RaiseEvent BaseValueChanged(Me, EventArgs.Empty)

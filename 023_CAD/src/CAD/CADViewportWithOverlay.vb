@@ -404,8 +404,10 @@ Public Class CADViewportWithOverlay
             hintWindows.Add(New HintWindow(Me, message, controls, overlay, height))
         End If
 
-        If qAnimationTimer Is Nothing Then PlanarReflectionBuffer = Me.Rendered.PlanarReflections
-        If qAnimationTimer Is Nothing Then qAnimationTimer = New Stopwatch()
+        If qAnimationTimer Is Nothing Then
+            PlanarReflectionBuffer = Me.Rendered.PlanarReflections
+            qAnimationTimer = New Stopwatch()
+        End If
         qAnimationTimer.Start()
     End Sub
 
