@@ -254,7 +254,7 @@ Public MustInherit Class AbstractBlastControl
     Protected Overrides Sub OnMouseMove(ByVal e As System.Windows.Forms.MouseEventArgs)
 
         'Get a value for what we are about to hover over
-        Dim obj As Object = Nothing
+        Dim hoverTarget As Object = Nothing
         ' Repeated move events at the same point are ignored so hover and tooltip state are not
         ' recomputed.
         If lastMouseMove = e.Location Then Exit Sub
@@ -296,7 +296,7 @@ Public MustInherit Class AbstractBlastControl
                     ' Items are hot only if they belong to this blast, or if they are unassigned
                     ' (-1) and UnspecifiedCanBeHot is set.
                     If ((hotDeck.BlastId = -1) And UnspecifiedCanBeHot) Or hotDeck.BlastId = _blastId Then
-                        obj = hotDeck
+                        hoverTarget = hotDeck
                         If Not ring.HotDeck Is hotDeck Then
                             ring.HotDeck = hotDeck
                             ring.HotCharge = Nothing
@@ -310,7 +310,7 @@ Public MustInherit Class AbstractBlastControl
 
                 If hotCharge IsNot Nothing Then
                     If ((hotCharge.BlastId = -1) And UnspecifiedCanBeHot) Or hotCharge.BlastId = _blastId Then
-                        obj = hotCharge
+                        hoverTarget = hotCharge
 
                         If Not ring.HotCharge Is hotCharge Then
                             ring.HotCharge = hotCharge
@@ -331,13 +331,13 @@ Public MustInherit Class AbstractBlastControl
 
         ' Nothing hot over a ring clears the hover ring; otherwise the tree node under the pointer
         ' becomes the tooltip target.
-        If Not _hoverRing Is Nothing AndAlso obj Is Nothing Then
+        If Not _hoverRing Is Nothing AndAlso hoverTarget Is Nothing Then
             _hoverRing.HotCharge = Nothing
             _hoverRing.HotDeck = Nothing
             Me.Invalidate(New Rectangle(Point.Round(_hoverRing.Bounds.Location), Size.Round(_hoverRing.Bounds.Size)))
             _hoverRing = Nothing
-        ElseIf obj Is Nothing Then
-            obj = MyBase.GetNodeAt(e.Location)
+        ElseIf hoverTarget Is Nothing Then
+            hoverTarget = MyBase.GetNodeAt(e.Location)
         End If
 
         If _hoverTimer Is Nothing Then
@@ -347,7 +347,7 @@ Public MustInherit Class AbstractBlastControl
         End If
         ' The timer restarts only when the hovered object changes, so moving within one charge
         ' does not reset the 500 ms delay.
-        If obj IsNot _lastTooltipObject Then
+        If hoverTarget IsNot _lastTooltipObject Then
             If _lastTooltipObject IsNot Nothing Then
                 _hoverTimer.Stop()
                 If _toolTip IsNot Nothing Then
@@ -357,7 +357,7 @@ Public MustInherit Class AbstractBlastControl
                 End If
             End If
 
-            _lastTooltipObject = obj
+            _lastTooltipObject = hoverTarget
             If _lastTooltipObject IsNot Nothing Then _hoverTimer.Start()
         End If
         MyBase.OnMouseMove(e)

@@ -130,8 +130,8 @@ Public Class AddRingsToRingsetCommand : Inherits AbstractUndoableCommand
             If Not [Enum].IsDefined(GetType(ErrorCodes), errorCode) Then
                 result = My.Resources.UI_Strings.str_An_unknown_error_occurred_while
             Else
-                Dim num As ErrorCodes = CType(Convert.ToInt32(errorCode), ErrorCodes)
-                Select Case num
+                Dim code As ErrorCodes = CType(Convert.ToInt32(errorCode), ErrorCodes)
+                Select Case code
                     Case ErrorCodes.CommonCommandErrors_NoProject
                         result = My.Resources.UI_Strings.str_The_source_project_cannot_be_found
                     Case ErrorCodes.CommonCommandErrors_NoScenario

@@ -118,12 +118,12 @@ Public Class BME_PropertiesForm
         ' When SIMULATE is off, nothing is cleared or highlighted.
         If SIMULATE Then
             Dim cvsRing As UUBase.Common.Core.Ring
-            Dim m3 As MeshResults
+            Dim meshResult As MeshResults
             Dim activeRingSet As RingSet
             Dim foundEntity As Boolean = False
             Dim bmeEntity As RingEntity
             cvsRing = TryCast(ringObject, UUBase.Common.Core.Ring)
-            m3 = TryCast(ringObject, MeshResults)
+            meshResult = TryCast(ringObject, MeshResults)
             ' Clearing first leaves only the new choice highlighted, across both the ring entity
             ' and all mesh Selected flags.
             ClearHighlightedRings()
@@ -150,8 +150,8 @@ Public Class BME_PropertiesForm
             End If
             ' A MeshResults selects only its own volume mesh. Any other object, or Nothing, leaves
             ' everything cleared.
-            If m3 IsNot Nothing Then
-                m3.VolumeMesh.Selected = True
+            If meshResult IsNot Nothing Then
+                meshResult.VolumeMesh.Selected = True
             End If
         End If
     End Sub

@@ -294,16 +294,16 @@ Public Class BatchRenameForm : Inherits ChildFormSuperClass : Implements INotify
         With CType(sender, ListBox)
             ' Index is -1 when there is no item to draw.
             If e.Index > -1 Then
-                Dim str As Object = .Items(e.Index)
+                Dim item As Object = .Items(e.Index)
                 e.DrawBackground()
                 e.DrawFocusRectangle()
                 Using sb As New SolidBrush(e.ForeColor)
 
-                    Dim numSize As SizeF = e.Graphics.MeasureString(str.ToString, e.Font)
+                    Dim textSize As SizeF = e.Graphics.MeasureString(item.ToString, e.Font)
                     ' The text is centred both ways in the item bounds.
-                    e.Graphics.DrawString(str.ToString, e.Font, sb, _
-                        Convert.ToSingle(e.Bounds.Left + (e.Bounds.Width / 2.0 - numSize.Width / 2.0F)), _
-                        Convert.ToSingle(e.Bounds.Top + (e.Bounds.Height / 2.0 - numSize.Height / 2.0F)))
+                    e.Graphics.DrawString(item.ToString, e.Font, sb, _
+                        Convert.ToSingle(e.Bounds.Left + (e.Bounds.Width / 2.0 - textSize.Width / 2.0F)), _
+                        Convert.ToSingle(e.Bounds.Top + (e.Bounds.Height / 2.0 - textSize.Height / 2.0F)))
 
                 End Using
             End If

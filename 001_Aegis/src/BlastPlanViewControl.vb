@@ -342,16 +342,16 @@ Public Class BlastPlanViewControl
 
 		' ToString and TryParse both use the current culture, so the shown default parses back
 		' unchanged.
-		Dim str As String = DialogFactory.InputBox(My.Resources.UI_Strings.str_Enter_the_Azimuth_Rotation_Offset,
+		Dim input As String = DialogFactory.InputBox(My.Resources.UI_Strings.str_Enter_the_Azimuth_Rotation_Offset,
 												   My.Resources.UI_Strings.str_Azimuth_Rotation_Angle_Offset,
 												   ret.ToString(), False)
 		' Cancel or empty input keeps the current rotation and does not recenter.
-		If String.IsNullOrEmpty(str) Then Exit Sub
+		If String.IsNullOrEmpty(input) Then Exit Sub
 
 		Dim dbl As Double
 		' Unparsable text leaves the rotation unchanged, but the viewport is still recentered
 		' below.
-		If Double.TryParse(str, dbl) Then Controller.AzimuthRotation = dbl
+		If Double.TryParse(input, dbl) Then Controller.AzimuthRotation = dbl
 
 		'Center the viewport
 		Viewport.Center = Controller.GetRingsetCenterOnViewingPlane()
@@ -417,11 +417,11 @@ Public Class BlastPlanViewControl
 			ret = lc.ConvertFromBase(ret)
 
 		'Show the input dialog box
-		Dim str As String = DialogFactory.InputBox(My.Resources.UI_Strings.str_enter_new_elevation, My.Resources.UI_Strings.str_Elevation1,
+		Dim input As String = DialogFactory.InputBox(My.Resources.UI_Strings.str_enter_new_elevation, My.Resources.UI_Strings.str_Elevation1,
 												   ret.ToString(), False)
 		Dim dbl As Double
 		' Cancel, empty or unparsable input leaves the elevation unchanged.
-		If String.IsNullOrEmpty(str) OrElse Not Double.TryParse(str, dbl) Then Exit Sub
+		If String.IsNullOrEmpty(input) OrElse Not Double.TryParse(input, dbl) Then Exit Sub
 
 		'Convert the value
 		If Not GlobalSettings.ActiveProject.Metric Then _

@@ -75,20 +75,20 @@ Public Class BlastProductCostTableHeader
                 ' Rounded first, then always shown with exactly two decimals and no grouping, e.g.
                 ' 1234.5 becomes "1234.50".
                 Dim number = _roundingProvider.Round(costItem.Quantity)
-                Dim num As String = number.ToString("0.00")
+                Dim formatted As String = number.ToString("0.00")
                 ' With Values the measuring unit follows the number, e.g. "12.00 kg"; otherwise
                 ' only the number.
-                Return If(_unitPostfix = PostfixOptions.Values, String.Format("{0} {1}", num, costItem.CostModelRuleUnits), num)
+                Return If(_unitPostfix = PostfixOptions.Values, String.Format("{0} {1}", formatted, costItem.CostModelRuleUnits), formatted)
             Case TableField.CostObjectUnitCost
                 Dim number = _roundingProvider.Round(costItem.CostModelRuleCost)
-                Dim num As String = number.ToString("0.00")
-                Return If(_unitPostfix = PostfixOptions.Values, String.Format("{0} {1}", num, currency_symbol), num)
+                Dim formatted As String = number.ToString("0.00")
+                Return If(_unitPostfix = PostfixOptions.Values, String.Format("{0} {1}", formatted, currency_symbol), formatted)
             Case TableField.CostObjectUnit
                 result = costItem.CostModelRuleUnits
             Case TableField.CostObjectTotal
                 Dim number = _roundingProvider.Round(costItem.TotalCostOfItem)
-                Dim num As String = number.ToString("0.00")
-                Return If(_unitPostfix = PostfixOptions.Values, String.Format("{0} {1}", num, currency_symbol), num)
+                Dim formatted As String = number.ToString("0.00")
+                Return If(_unitPostfix = PostfixOptions.Values, String.Format("{0} {1}", formatted, currency_symbol), formatted)
 
             Case TableField.Blank
                 result = String.Empty
@@ -121,8 +121,8 @@ Public Class BlastProductCostTableHeader
                 ' An empty list sums to 0, giving "0.00".
                 Dim amount = data.Sum(Function(s) s.TotalCostOfItem)
                 Dim number = _roundingProvider.Round(amount)
-                Dim num As String = number.ToString("0.00")
-                Return If(_unitPostfix = PostfixOptions.Values, String.Format("{0} {1}", num, currentySymbol), num)
+                Dim formatted As String = number.ToString("0.00")
+                Return If(_unitPostfix = PostfixOptions.Values, String.Format("{0} {1}", formatted, currentySymbol), formatted)
         End Select
         ' Only the Total column has a footer total; every other field gets an empty string.
         Return String.Empty

@@ -171,13 +171,13 @@ Partial Public Class BlastTimingControl
 			Exit Sub
 		End If
 
-		Dim num As Double = Double.NaN
-		Dim success = Double.TryParse(e.NewText, num)
+		Dim milliseconds As Double = Double.NaN
+		Dim success = Double.TryParse(e.NewText, milliseconds)
 
-		If success AndAlso num >= 0 Then
+		If success AndAlso milliseconds >= 0 Then
 			' Input is in milliseconds and the module takes seconds, so "250" becomes 0.25.
 			' Negative or unparsable text cancels the edit and keeps the old value.
-			timingModule.addTiming(editedCharge, Me.Blast.TimingParameters, num / 1000.0, False)
+			timingModule.addTiming(editedCharge, Me.Blast.TimingParameters, milliseconds / 1000.0, False)
 		Else
 			e.Cancel = True
 			Exit Sub

@@ -58,7 +58,7 @@ Public Class BulkSplitCharges
             Return 0
         End If
 
-        Dim str As Double = _stemlength
+        Dim stemLength As Double = _stemlength
 
         Dim strlength As List(Of Double) = Me._strlength
 
@@ -86,7 +86,7 @@ Public Class BulkSplitCharges
                 lastButOneChargeAdded = lastChargeAdded.Clone(lastChargeAdded.Hole)
 
                 'The top half ends a stemming length above dist
-                lastButOneChargeAdded.To = dist - str
+                lastButOneChargeAdded.To = dist - stemLength
 
                 'Order out the primers
                 lastButOneChargeAdded.BlastId = lastChargeAdded.BlastId

@@ -22,8 +22,8 @@ Public Class ChargeExplosiveCommandErrorMessageFormatter
         If Not [Enum].IsDefined(ErrorCodeType, errorCode) Then
             Return My.Resources.UI_Strings.str_An_unknown_error_has_occurred
         End If
-        Dim errorcode2 As AbstractUndoableCommand.ErrorCodes = CType(errorCode, AbstractUndoableCommand.ErrorCodes)
-        Select Case errorcode2
+        Dim code As AbstractUndoableCommand.ErrorCodes = CType(errorCode, AbstractUndoableCommand.ErrorCodes)
+        Select Case code
             Case AbstractUndoableCommand.ErrorCodes.BACK_BREAK_LOWER_THAN_DRILLED
                 Return My.Resources.UI_Strings.str_Cannot_update_the_explosive_because
             Case AbstractUndoableCommand.ErrorCodes.NO_HOLES_FOUND

@@ -34,8 +34,8 @@ Public Class ChargeLengthCommandErrorMessageFormatter
         If Not [Enum].IsDefined(ErrorCodeType, errorCode) Then
             Return My.Resources.UI_Strings.str_An_unknown_error_has_occurred
         End If
-        Dim errorcode2 As AbstractUndoableCommand.ErrorCodes = CType(errorCode, AbstractUndoableCommand.ErrorCodes)
-        Select Case errorcode2
+        Dim code As AbstractUndoableCommand.ErrorCodes = CType(errorCode, AbstractUndoableCommand.ErrorCodes)
+        Select Case code
             Case AbstractUndoableCommand.ErrorCodes.MANUALLY_TRIMMED_CHARGES_SELECTED
                 If isPlural Then
                     Return My.Resources.UI_Strings.str_One_or_more_of_the_selected_charges_do

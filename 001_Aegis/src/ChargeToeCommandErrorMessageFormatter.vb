@@ -29,8 +29,8 @@ Public Class ChargeToeCommandErrorMessageFormatter
         If Not [Enum].IsDefined(ErrorCodeType, errorCode) Then
             Return My.Resources.UI_Strings.str_An_unknown_error_has_occurred_while1
         End If
-        Dim errorcode2 As AbstractUndoableCommand.ErrorCodes = CType(errorCode, AbstractUndoableCommand.ErrorCodes)
-        Select Case errorcode2
+        Dim code As AbstractUndoableCommand.ErrorCodes = CType(errorCode, AbstractUndoableCommand.ErrorCodes)
+        Select Case code
             Case AbstractUndoableCommand.ErrorCodes.NO_HOLES_FOUND
                 If isPlural Then
                     Return My.Resources.UI_Strings.str_No_selected_charges_found

@@ -17,20 +17,20 @@ Public Class CostPerWeightUnitSelectorControl
         Dim weightCO = TryCast(unit_converter, WeightConverter)
         If weightCO IsNot Nothing Then
             weightCO.TargetIndex = 0
-            Dim text = $"{New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.Nearest, 0.01).RoundToString(weightCO.ConvertFromBase(base_value))} {weightCO.getName(weightCO.TargetIndex)}"
-            Dim size = TextRenderer.MeasureText(text, Font)
-            Dim w_metric = size.Width
+            Dim metricText = $"{New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.Nearest, 0.01).RoundToString(weightCO.ConvertFromBase(base_value))} {weightCO.getName(weightCO.TargetIndex)}"
+            Dim metricSize = TextRenderer.MeasureText(metricText, Font)
+            Dim w_metric = metricSize.Width
             ' TargetIndex is converter state that both ConvertFromBase and getName read, so set it
             ' before each conversion; it stays 1 afterwards.
             weightCO.TargetIndex = 1
-            Dim text2 = $"{New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.Nearest, 0.01).RoundToString(weightCO.ConvertFromBase(base_value))} {weightCO.getName(weightCO.TargetIndex)}"
-            Dim size2 = TextRenderer.MeasureText(text2, Font)
-            Dim w_imp = size2.Width
+            Dim imperialText = $"{New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.Nearest, 0.01).RoundToString(weightCO.ConvertFromBase(base_value))} {weightCO.getName(weightCO.TargetIndex)}"
+            Dim imperialSize = TextRenderer.MeasureText(imperialText, Font)
+            Dim w_imp = imperialSize.Width
             ' Buttons and labels all take the wider measured text plus 10, so both columns line
             ' up; widths 80 and 95 give 105.
             Dim w = Math.Max(w_metric, w_imp) + 10
-            btn_kg.Text = String.Format(My.Resources.UI_Strings.str_span_width_span_span_width_Cost_per, w, text)
-            btn_lb.Text = String.Format(My.Resources.UI_Strings.str_span_width_span_span_width_Cost_per1, w, text2)
+            btn_kg.Text = String.Format(My.Resources.UI_Strings.str_span_width_span_span_width_Cost_per, w, metricText)
+            btn_lb.Text = String.Format(My.Resources.UI_Strings.str_span_width_span_span_width_Cost_per1, w, imperialText)
             lbl_metric.Text =
                 String.Format(My.Resources.UI_Strings.str_span_width_Metric_span_span_width3,
                     w)

@@ -247,8 +247,8 @@ Partial Public Class CreateRingSet5
     End Sub
 
     Private Function GetGridColumn() As GridCell
-        Dim t3 = TryCast(outputGrid.PrimaryGrid.Rows.First, GridRow)
-        Return t3.Cells.Last
+        Dim firstRow = TryCast(outputGrid.PrimaryGrid.Rows.First, GridRow)
+        Return firstRow.Cells.Last
 
     End Function
 
@@ -262,24 +262,24 @@ Partial Public Class CreateRingSet5
     Private Function AddLogo(ByVal img As Image, ByVal color As Color) As Image
         Dim r As Image
         Dim colorBrush As SolidBrush
-        Dim r2 As Graphics
+        Dim g As Graphics
 
         ' The drawing goes on a clone, so the caller's image is left unchanged.
         r = CType(img.Clone, Image)
-        r2 = Graphics.FromImage(r)
+        g = Graphics.FromImage(r)
 
         Dim p = Pens.DarkGray
 
-        r2.DrawSafeLine(p, 1, r.Height - 2, 4, r.Height - 2)
-        r2.DrawSafeLine(p, 0, r.Height - 2 - 1, 0, r.Height - 2 - 4)
-        r2.DrawSafeLine(p, 5, r.Height - 2 - 1, 5, r.Height - 2 - 4)
-        r2.DrawSafeLine(p, 1, r.Height - 2 - 4 - 1, 4, r.Height - 2 - 4 - 1)
+        g.DrawSafeLine(p, 1, r.Height - 2, 4, r.Height - 2)
+        g.DrawSafeLine(p, 0, r.Height - 2 - 1, 0, r.Height - 2 - 4)
+        g.DrawSafeLine(p, 5, r.Height - 2 - 1, 5, r.Height - 2 - 4)
+        g.DrawSafeLine(p, 1, r.Height - 2 - 4 - 1, 4, r.Height - 2 - 4 - 1)
 
         colorBrush = New SolidBrush(color)
         Using colorBrush
             ' The colour fills a 4x4 square inside the outline drawn above, 2 pixels up from the
             ' bottom edge.
-            r2.FillRectangle(colorBrush, 1, r.Height - 4 - 2, 4, 4)
+            g.FillRectangle(colorBrush, 1, r.Height - 4 - 2, 4, 4)
         End Using
 
         Return r

@@ -203,10 +203,10 @@ Partial Public MustInherit Class CustomTableWithTotalsItem
             row.FilteringData.Clear()
             For I As Integer = 0 To Me._headers.Count - 1
                 Dim header As TableHeader = Me._headers(I)
-                Dim obj As Object = row.ReferenceToRowObject
-                row.DisplayData.Add(header.GetFormattedValue(row.Data(I), obj, isProjectMetric))
-                row.FilteringData.Add(header.GetValueForFiltering(row.Data(I), obj, isProjectMetric))
-                row.SortingData.Add(header.GetValueForSorting(row.Data(I), obj, isProjectMetric))
+                Dim rowObject As Object = row.ReferenceToRowObject
+                row.DisplayData.Add(header.GetFormattedValue(row.Data(I), rowObject, isProjectMetric))
+                row.FilteringData.Add(header.GetValueForFiltering(row.Data(I), rowObject, isProjectMetric))
+                row.SortingData.Add(header.GetValueForSorting(row.Data(I), rowObject, isProjectMetric))
             Next
         Next
     End Sub
@@ -346,13 +346,13 @@ Partial Public MustInherit Class CustomTableWithTotalsItem
     End Function
 
     Protected Overridable Function GetHeader() As String()
-        Dim str() As String
-        ReDim str(_headers.Count - 1)
+        Dim headerTexts() As String
+        ReDim headerTexts(_headers.Count - 1)
         For I As Integer = 0 To Me._headers.Count - 1
             Dim h As TableHeader = Me._headers(I)
-            str(I) = h.getHeader(_project.Metric)
+            headerTexts(I) = h.getHeader(_project.Metric)
         Next
-        Return str
+        Return headerTexts
     End Function
 
     Protected Overridable Function getRows() As String()()

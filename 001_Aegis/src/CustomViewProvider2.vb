@@ -106,14 +106,14 @@ Public Class CustomViewProvider2
 		If select_item Then comboBox.SelectedItem = comboItem
 	End Sub
 	Public Function GenerateUniqueKey() As String
-		Dim num As Integer = 1
+		Dim counter As Integer = 1
 		Dim key As String = My.Resources.UI_Strings.str_Custom_View
 		' The resource string is a format pattern whose {0} takes a counter; the first unused
 		' number wins, so with 1 and 2 taken the pattern is filled with 3.
-		While Not IsKeyUnique(String.Format(key, num))
-			num += 1
+		While Not IsKeyUnique(String.Format(key, counter))
+			counter += 1
 		End While
-		Return String.Format(key, num)
+		Return String.Format(key, counter)
 	End Function
 	Public Function IsKeyUnique(key As String) As Boolean
 		Return Not _views.ContainsKey(key)
