@@ -47,7 +47,7 @@ Public Class AegisMeshList
         Dim mesh_list As New List(Of AegisMesh)
         For Each m In Me
             If TypeOf (m) Is AegisMesh Then
-                With CType(m, AegisMesh)
+                With m
                     If .Type = type Then mesh_list.Add(m)
                 End With
             End If

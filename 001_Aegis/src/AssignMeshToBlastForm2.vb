@@ -135,7 +135,7 @@ Partial Public Class AssignMeshToBlastForm2
                 ' This grid reuses the pre-blast origin and X, Y and Z resolution, so both grids
                 ' can be compared cell by cell below. It holds only the break mesh.
                 rockDefinitionBlast = New UUBase.FragmentationCalculation.VoxelRockDefinition(voxelSize, New UUBase.Common.Math.Geometry.Point3(rockDefinitionPreBlast.X0, rockDefinitionPreBlast.Y0, rockDefinitionPreBlast.Z0), rockDefinitionPreBlast.XRes, rockDefinitionPreBlast.YRes, rockDefinitionPreBlast.ZRes, {breakMesh}, {})
-                Me.UpdateProgress(CType(context, Threading.SynchronizationContext), My.Resources.UI_Strings.str_Computing_post_blast_volumes, 50)
+                Me.UpdateProgress(context, My.Resources.UI_Strings.str_Computing_post_blast_volumes, 50)
                 ' Post-blast progress runs from 50 to 80 percent.
                 AddHandler rockDefinitionBlast.SliceComputed, Sub(slice) Me.UpdateProgress(context, My.Resources.UI_Strings.str_Computing_post_blast_volumes1, CInt(50 + 30 * (slice + 1) / rockDefinitionBlast.YRes))
 
@@ -148,7 +148,7 @@ Partial Public Class AssignMeshToBlastForm2
                     approxResolution = UUBase.Common.Math.Rounding.GetRoundingToNearestOne().Round(converter.ConvertFromBase(approxResolution))
                 End If
 
-                CType(context, Threading.SynchronizationContext).Post(Sub()
+                context.Post(Sub()
                                                                           Dim toolTip As String
                                                                           toolTip = String.Format(My.Resources.UI_Strings.str_The_mesh_resolution_is_too_small_to)
 
@@ -172,7 +172,7 @@ Partial Public Class AssignMeshToBlastForm2
             For slice As Integer = 0 To rockDefinitionPreBlast.YRes - 1
                 ' Comparison progress runs from 80 percent towards 100. Slice is used without +1,
                 ' so the last slice of 100 reports 99.
-                Me.UpdateProgress(CType(context, Threading.SynchronizationContext), My.Resources.UI_Strings.str_Comparing_volumes, CInt(80 + 20 * slice / rockDefinitionBlast.YRes))
+                Me.UpdateProgress(context, My.Resources.UI_Strings.str_Comparing_volumes, CInt(80 + 20 * slice / rockDefinitionBlast.YRes))
 
                 Dim unpackSliceReference As Short(,) = rockDefinitionPreBlast.unpackSlice(slice)
                 Dim unpackSliceTarget As Short(,) = rockDefinitionBlast.unpackSlice(slice)

@@ -98,8 +98,7 @@ Public Class AttenuationChartOptions
   Public Function Clone() As AttenuationChartOptions
     ' Both line styles must be set, because each is cloned. Colours and flags are value types and
     ' copy directly.
-    Dim result = New AttenuationChartOptions() With {.AttenuationLineStyle = AttenuationLineStyle.Clone(), .AttenuationOverlayLineStyle = AttenuationOverlayLineStyle.Clone(), .DataPointColor = DataPointColor, .DataPointExcludedColor = DataPointExcludedColor, .DisplayMetricUnits = DisplayMetricUnits, .ShowMinorGridLines = ShowMinorGridLines, .ShowLegend = ShowLegend, .YAxisUnits = YAxisUnits, .isAxisNumberFormatNormal = isAxisNumberFormatNormal}
-    Return result
+    Return New AttenuationChartOptions() With {.AttenuationLineStyle = AttenuationLineStyle.Clone(), .AttenuationOverlayLineStyle = AttenuationOverlayLineStyle.Clone(), .DataPointColor = DataPointColor, .DataPointExcludedColor = DataPointExcludedColor, .DisplayMetricUnits = DisplayMetricUnits, .ShowMinorGridLines = ShowMinorGridLines, .ShowLegend = ShowLegend, .YAxisUnits = YAxisUnits, .isAxisNumberFormatNormal = isAxisNumberFormatNormal}
   End Function
 
   Public Sub ApplyOptionsToChart(ByVal attenuation_chart As DoubleLogChartControl)

@@ -44,8 +44,7 @@ Public Class BlockModelNode
 
     Public ReadOnly Property AllowDelete As Boolean Implements IDeleteable.AllowDelete
         Get
-            Dim value As Boolean = Not (_project?.GlobalSettings Is Nothing OrElse _project.GlobalSettings.ReadOnlyMode)
-            Return value
+            Return Not (_project?.GlobalSettings Is Nothing OrElse _project.GlobalSettings.ReadOnlyMode)
         End Get
     End Property
 

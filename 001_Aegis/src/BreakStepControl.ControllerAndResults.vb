@@ -112,15 +112,15 @@ Partial Public Class BreakStepControl
         ControlExtensions.Initialize(New DoubleUnitInput3() {dui_break_radius, dui_unit_charge_length, dui_burden, dui_spacing}, New LengthConverter(1), 1, 3, DisplayBaseUnits, 3)
         ControlExtensions.Initialize(New DoubleUnitInput3() {dui_static_compressive_strength, dui_static_tensile_strength}, New PressureConverter(7), 7, 2, DisplayBaseUnits, 2)
         ControlExtensions.Initialize(New DoubleUnitInput3() {dui_explosive_detonation_pressure, dui_thermochemical_pressure}, New PressureConverter(5), 5, 2, DisplayBaseUnits, 4)
-        ControlExtensions.Initialize(dui_current_pattern_sb_ratio, New PercentConverter(CType(1, UUBase.Common.Math.Units.Percent.Unit)), 1, 1, DisplayBaseUnits, 2)
+        ControlExtensions.Initialize(dui_current_pattern_sb_ratio, New PercentConverter(UUBase.Common.Math.Units.Percent.Unit.Fraction), 1, 1, DisplayBaseUnits, 2)
         ' These two overlap inputs are initialized without DisplayBaseUnits, so their units do not
         ' follow that setting as the other inputs do.
-        ControlExtensions.Initialize(New DoubleUnitInput3() {dui_hole_spacing_overlap, dui_burden_overlap}, New PercentConverter(CType(1, UUBase.Common.Math.Units.Percent.Unit)), 0, 2)
+        ControlExtensions.Initialize(New DoubleUnitInput3() {dui_hole_spacing_overlap, dui_burden_overlap}, New PercentConverter(UUBase.Common.Math.Units.Percent.Unit.Fraction), 0, 2)
         ControlExtensions.Initialize(dui_time_to_free_face, New TimeConverter(1), 1, 1, DisplayBaseUnits, 2)
         ControlExtensions.Initialize(dui_unit_charge_volume, New VolumeConverter(0), 0, 1, DisplayBaseUnits, 2)
         ControlExtensions.Initialize(dui_unit_charge_weight, New WeightConverter(0), 0, 1, DisplayBaseUnits, 2)
         ControlExtensions.Initialize(dui_unit_charge_energy, New EnergyConverter(0), 0, 1, DisplayBaseUnits, 2)
-        ControlExtensions.Initialize(New DoubleUnitInput3() {dui_internal_surface_area}, New AreaConverter(CType(0, UUBase.Common.Math.Units.Area.Unit), CType(1, UUBase.Common.Math.Units.Area.Unit)), 0, 1, DisplayBaseUnits, 2)
+        ControlExtensions.Initialize(New DoubleUnitInput3() {dui_internal_surface_area}, New AreaConverter(UUBase.Common.Math.Units.Area.Unit.SquareMeter, UUBase.Common.Math.Units.Area.Unit.SquareFeet), 0, 1, DisplayBaseUnits, 2)
         ControlExtensions.Initialize(New DoubleUnitInput3() {dui_impulse_force}, New ForceSecondUnitConverter(0), 4, 1, DisplayBaseUnits, 2)
 
         CircleOverlapFigure1.LengthTargetUnit = If(DisplayBaseUnits, 1, 3)

@@ -216,7 +216,7 @@ Public Class ChangeHoleDrillingParameters
         holeDiameterMM = CDbl(TryCast(Me.CmbHoleDiameter.SelectedItem, DevComponents.DotNetBar.ButtonItem).Tag)
 
         If _dp IsNot Nothing AndAlso Not _loadingDiameters Then
-            If _chargeRadii Is Nothing Then _chargeRadii = (From c In _dp.Charges Select CDbl(c.Radius)).ToList()
+            If _chargeRadii Is Nothing Then _chargeRadii = (From c In _dp.Charges Select c.Radius).ToList()
             ' Millimetre diameter to metre radius: 102 mm / 2000 = 0.051 m.
             _dp.Radius = holeDiameterMM / 2000 'Radius is in metres!
 

@@ -40,8 +40,7 @@ Public Class ChargeTooltipOverlay
 			sb.Append(Me.mHotCharge.Explosive.ID)
 			Dim id As String = Me.mHotCharge.GetId(False)
 			' The first item is the charge id from GetId(False), the second the body text.
-			Dim tooltip_as_tuple As System.Tuple(Of String, String) = New System.Tuple(Of String, String)(id, sb.ToString)
-			Return tooltip_as_tuple
+			Return New System.Tuple(Of String, String)(id, sb.ToString)
 		End If
 	End Function
 #End Region

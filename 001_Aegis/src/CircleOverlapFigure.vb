@@ -360,13 +360,13 @@ Partial Public Class CircleOverlapFigure
         numberFormat = String.Format("", New String(If(_displayTrailingZeros, "0"c, "#"c), _displayedDigits))
         ' Stored lengths and percentages are treated as being in unit 1 and converted to the
         ' chosen display unit.
-        value = Length.Convert(_trueSpacing, CType(1, Length.Unit), _lengthTargetUnit)
+        value = Length.Convert(_trueSpacing, Length.Unit.Meter, _lengthTargetUnit)
         strSpacing = String.Format("", value.ToString(numberFormat), Length.getName(_lengthTargetUnit))
-        value = Length.Convert(_trueBurden, CType(1, Length.Unit), _lengthTargetUnit)
+        value = Length.Convert(_trueBurden, Length.Unit.Meter, _lengthTargetUnit)
         strBurden = String.Format("", value.ToString(numberFormat), Length.getName(_lengthTargetUnit))
-        value = Percent.Convert(_burdenOverlap, CType(1, Percent.Unit), _percentTargetUnit)
+        value = Percent.Convert(_burdenOverlap, Percent.Unit.Fraction, _percentTargetUnit)
         strBurdenOverlap = String.Format("", value.ToString(numberFormat), Percent.getName(_percentTargetUnit))
-        value = Percent.Convert(_spacingOverlap, CType(1, Percent.Unit), _percentTargetUnit)
+        value = Percent.Convert(_spacingOverlap, Percent.Unit.Fraction, _percentTargetUnit)
         strSpacingOverlap = String.Format("", value.ToString(numberFormat), Percent.getName(_percentTargetUnit))
 
         ' The origin sits one spacing offset below the top, so the spacing circle, drawn that

@@ -15,12 +15,10 @@ Public Class CompareCostRules
         If x Is Nothing OrElse y Is Nothing OrElse x.GetType IsNot GetType(CostRule) OrElse y.GetType IsNot GetType(CostRule) Then Return False
 
         If x.Product = CostRule.ProductType.Explosive AndAlso y.Product = CostRule.ProductType.Explosive Then
-            Dim equl = CompareCostRulesOfExplosive(x, y)
-            Return equl
+            Return CompareCostRulesOfExplosive(x, y)
         Else
             If x.Product = CostRule.ProductType.Detonator AndAlso y.Product = CostRule.ProductType.Detonator Then
-                Dim equl = CompareCostRulesOfDetonatorMagLift(x, y)
-                Return equl
+                Return CompareCostRulesOfDetonatorMagLift(x, y)
             Else
                 ' This branch also covers a mixed pair, such as an explosive against a
                 ' detonator. It compares the whole name, ignoring case, under the current

@@ -199,8 +199,7 @@ Partial Public Class CreateRingSet5
         ' Spacings repeat in a cycle. Index 5 with two spacings uses spacings(1).
         Dim effectivedIndex = index Mod spacings.Count
 
-        Dim x = spacings(effectivedIndex)
-        Return x
+        Return spacings(effectivedIndex)
     End Function
 
     Private Function DistanceDisplayString(ByVal distance As Double) As String

@@ -89,7 +89,7 @@ Public MustInherit Class CustomTableItem
     _showTotals = reader.ReadBoolean()
 
     ' head data
-    Dim headerCount As Integer = CInt(reader.ReadInt32)
+    Dim headerCount As Integer = reader.ReadInt32
     For i As Integer = 1 To headerCount
       ' Each header is built by a headerType constructor that takes the stream, so that
       ' constructor must read exactly what TableHeader.writeToStream wrote. Every Add raises
