@@ -262,9 +262,9 @@ Public MustInherit Class AbstractBlastControl
 
         If _2dRings Is Nothing Then Exit Sub
 
-        ' Only the first 210 pixels are tested against the ring drawings, the same width as
-        ' BlastRingColumnHeader.RING_WIDTH; change both together.
-        If e.X < 210 Then
+        ' Only points within the first BlastRingColumnHeader.RING_WIDTH pixels are tested against
+        ' the ring drawings.
+        If e.X < BlastRingColumnHeader.RING_WIDTH Then
             Dim loc As New Point(e.X, e.Y)
 
             For Each ring As RingRenderer2D In Me._2dRings

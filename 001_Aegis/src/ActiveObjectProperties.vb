@@ -52,36 +52,34 @@ Partial Public Class ActiveObjectProperties
     End Sub
 
     Private Sub EnumerationComboBox1_SelectedIndexChanged(sender As Object)
-        If EnumerationComboBox1.SelectedIndex = 0 Then
+        If EnumerationComboBox1.SelectedIndex = ObjectLevel.Hole Then
             Me.AdvPropertyGrid1.SelectedObject = mActiveProject.ActiveHole(True)
         End If
     End Sub
 
     Private Sub EnumerationComboBox1_TextChanged()
-        ' The literal indices follow the ObjectLevel order, so 2 is RingEntity, 1 is Ring and 5 is
-        ' RingLoadingParameters.
-        If EnumerationComboBox1.SelectedIndex = 2 Then
+        If EnumerationComboBox1.SelectedIndex = ObjectLevel.RingEntity Then
             Me.AdvPropertyGrid1.SelectedObject = mActiveProject.ActiveRingEntity
         End If
-        If EnumerationComboBox1.SelectedIndex = 1 Then
+        If EnumerationComboBox1.SelectedIndex = ObjectLevel.Ring Then
             Me.AdvPropertyGrid1.SelectedObject = If(mActiveProject.ActiveRingEntity Is Nothing, Nothing, mActiveProject.ActiveRingEntity.Ring)
         End If
-        If EnumerationComboBox1.SelectedIndex = 5 Then
+        If EnumerationComboBox1.SelectedIndex = ObjectLevel.RingLoadingParameters Then
             Me.AdvPropertyGrid1.SelectedObject = If(mActiveProject.ActiveRingEntity Is Nothing, Nothing, mActiveProject.ActiveRingEntity.LoadingParameters)
         End If
     End Sub
 
     Private Sub EnumerationComboBox1_SelectedIndexChanged_1(sender As Object)
-        If EnumerationComboBox1.SelectedIndex = 3 Then
+        If EnumerationComboBox1.SelectedIndex = ObjectLevel.Ringset Then
             Me.AdvPropertyGrid1.SelectedObject = mActiveProject.ActiveStope
         End If
-        If EnumerationComboBox1.SelectedIndex = 6 Then
+        If EnumerationComboBox1.SelectedIndex = ObjectLevel.RingsetLoadingParameters Then
             Me.AdvPropertyGrid1.SelectedObject = If(mActiveProject.ActiveStope Is Nothing, Nothing, mActiveProject.ActiveStope.LoadingParameters)
         End If
     End Sub
 
     Private Sub EnumerationComboBox1_TextChanged_1()
-        If EnumerationComboBox1.SelectedIndex = 4 Then
+        If EnumerationComboBox1.SelectedIndex = ObjectLevel.Scenario Then
             Me.AdvPropertyGrid1.SelectedObject = mActiveProject.ActiveScenario
         End If
     End Sub

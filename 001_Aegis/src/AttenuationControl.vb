@@ -212,11 +212,11 @@ Partial Public Class AttenuationControl
 
             dui_b_value_slope.IsInputReadOnly = False
 
-            ' In custom mode the slope and intercept can be typed only when rock type index 5 is
+            ' In custom mode the slope and intercept can be typed only when the Custom rock type is
             ' selected; any other rock type keeps them read-only.
-            dui_b_value_slope.IsInputReadOnly = Not cbo_rock_type.SelectedIndex = 5
+            dui_b_value_slope.IsInputReadOnly = Not cbo_rock_type.SelectedIndex = RockStrengthPresets.RockStrengthType.Custom
 
-            dui_k_value_intercept.IsInputReadOnly = Not cbo_rock_type.SelectedIndex = 5
+            dui_k_value_intercept.IsInputReadOnly = Not cbo_rock_type.SelectedIndex = RockStrengthPresets.RockStrengthType.Custom
 
         ElseIf cbo_data_entry.SelectedIndex = 1 Then
 
@@ -353,9 +353,9 @@ Partial Public Class AttenuationControl
         ' locked by cbo_data_entry_SelectedIndexChanged.
         If Not Controller.IsCustomDataEntry Then Return
 
-        dui_b_value_slope.IsInputReadOnly = Not cbo_rock_type.SelectedIndex = 5
+        dui_b_value_slope.IsInputReadOnly = Not cbo_rock_type.SelectedIndex = RockStrengthPresets.RockStrengthType.Custom
 
-        dui_k_value_intercept.IsInputReadOnly = Not cbo_rock_type.SelectedIndex = 5
+        dui_k_value_intercept.IsInputReadOnly = Not cbo_rock_type.SelectedIndex = RockStrengthPresets.RockStrengthType.Custom
 
         UpdateRockCharacter()
 
