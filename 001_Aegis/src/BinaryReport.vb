@@ -122,8 +122,7 @@ Public Partial Class BinaryReport
 
 #Region "Equality"
     Public Overrides Function Equals(obj As Object) As Boolean
-        Dim isSelf As Boolean = Object.ReferenceEquals(Me, obj)
-        If isSelf Then
+        If Object.ReferenceEquals(Me, obj) Then
             Return True
         End If
 

@@ -182,8 +182,7 @@ Public Class BreakController
         If _selectedBreakModelVariationIndex < 0 Then Return Nothing
         ' The index is a position in the dictionary's enumeration order, not a key. Out-of-range
         ' and negative indexes give Nothing, and the break radius then becomes NaN.
-        Dim brs = _breakModelVariations.ElementAt(_selectedBreakModelVariationIndex)
-        Return brs.Value
+        Return _breakModelVariations.ElementAt(_selectedBreakModelVariationIndex).Value
     End Function
 
     Public Function GetBasicPattern() As BasicPattern

@@ -140,9 +140,8 @@ Partial Public Class ComparisonTableHeader
                 Return blastIdBuilder.ToString()
 
             Case TableField.PriorBlastEquality
-                Dim equal As Boolean = comparison.PreBlastVoidEquality
                 ' Boolean.ToString gives "True" or "False", the same in every culture.
-                Return equal.ToString()
+                Return comparison.PreBlastVoidEquality.ToString()
 
             Case TableField.LeftMinusRightVolume
                 resultAsDouble = comparison.LeftMinusRightVolume
