@@ -95,17 +95,17 @@ Public Class BlastColorChargeScreenElement
 
             ' A visual change in the blasts also forces recalculation. The snapshot is refreshed
             ' right away, so one change triggers only one recalculation.
-            Dim tempcheck = BlastCollectionCopyIsValid()
-            If tempcheck Then
+            Dim copyIsStale = BlastCollectionCopyIsStale()
+            If copyIsStale Then
                 CopyBlast()
             End If
 
 
-            Return tempcheck
+            Return copyIsStale
         End If
     End Function
 
-    Private Function BlastCollectionCopyIsValid() As Boolean
+    Private Function BlastCollectionCopyIsStale() As Boolean
 
 
         If Me.Blasts Is Nothing AndAlso _blast_copy Is Nothing Then

@@ -59,13 +59,13 @@ Public Class BlastColorHolesScreenElement
             Return True
         Else
 
-            Dim tempcheck = BlastCollectionCopyIsValid()
-            If tempcheck Then
+            Dim copyIsStale = BlastCollectionCopyIsStale()
+            If copyIsStale Then
                 CopyBlast()
             End If
 
 
-            Return tempcheck
+            Return copyIsStale
         End If
     End Function
 
@@ -101,7 +101,7 @@ Public Class BlastColorHolesScreenElement
         Return _cachedUnavailableHoles
     End Function
 
-    Private Function BlastCollectionCopyIsValid() As Boolean
+    Private Function BlastCollectionCopyIsStale() As Boolean
 
         If Me.Blasts Is Nothing AndAlso _blast_copy Is Nothing Then
             Return False

@@ -113,11 +113,11 @@ Partial Public Class BlastTimingControl
 		If deck IsNot Nothing Then
 			' Rows are searched only at the third level: ring set, then ring, then charge or deck
 			' row.
-			For Each node1 As Node In Me.Nodes
-				For Each node2 As Node In node1.Nodes
-					For Each childElectricStarterNode As Node In node2.Nodes
-						If TypeOf childElectricStarterNode Is BlastSlotDeckRow Then
-							Dim slotDeckRow As BlastSlotDeckRow = DirectCast(childElectricStarterNode, BlastSlotDeckRow)
+			For Each ringSetNode As Node In Me.Nodes
+				For Each ringNode As Node In ringSetNode.Nodes
+					For Each rowNode As Node In ringNode.Nodes
+						If TypeOf rowNode Is BlastSlotDeckRow Then
+							Dim slotDeckRow As BlastSlotDeckRow = DirectCast(rowNode, BlastSlotDeckRow)
 							If slotDeckRow.SlotDeck Is deck Then
 								Me.SelectedNodes.Clear()
 								Me.SelectedNode = slotDeckRow
@@ -125,8 +125,8 @@ Partial Public Class BlastTimingControl
 							End If
 						End If
 					Next
-				Next node2
-			Next node1
+				Next ringNode
+			Next ringSetNode
 			Return
 		End If
 
@@ -137,20 +137,20 @@ Partial Public Class BlastTimingControl
 			' on every renderer.
 			Me._hoverRing.SelectedCharge = nearestCharge
 
-			For Each node1 As Node In Me.Nodes
-				For Each node2 As Node In node1.Nodes
-					For Each childElectricStarterNode As Node In node2.Nodes
-						If TypeOf childElectricStarterNode Is BlastChargeRow Then
-							Dim electricStarterRow As BlastChargeRow = DirectCast(childElectricStarterNode, BlastChargeRow)
-							If electricStarterRow.Charge Is nearestCharge Then
+			For Each ringSetNode As Node In Me.Nodes
+				For Each ringNode As Node In ringSetNode.Nodes
+					For Each rowNode As Node In ringNode.Nodes
+						If TypeOf rowNode Is BlastChargeRow Then
+							Dim chargeRow As BlastChargeRow = DirectCast(rowNode, BlastChargeRow)
+							If chargeRow.Charge Is nearestCharge Then
 								Me.SelectedNodes.Clear()
-								Me.SelectedNode = electricStarterRow
+								Me.SelectedNode = chargeRow
 								Return
 							End If
 						End If
 					Next
-				Next node2
-			Next node1
+				Next ringNode
+			Next ringSetNode
 
 		Else
 			Me.SelectedNodes.Clear()
@@ -201,25 +201,25 @@ Partial Public Class BlastTimingControl
 		timeScaleMin = Double.PositiveInfinity
 		timeScaleMax = 0.0
 
-		For Each node1 As Node In Me.Nodes
-			If node1.Expanded Then
-				For Each node2 As Node In node1.Nodes
-					If node2.Expanded Then
-						For Each node3 As Node In node2.Nodes
-							If TypeOf node3 Is BlastChargeRow Then
-								Dim ElectricStarterRow As BlastChargeRow = DirectCast(node3, BlastChargeRow)
-								timeScaleMin = Math.Min(timeScaleMin, ElectricStarterRow.Charge.StartTime)
-								Dim endTime = ElectricStarterRow.Charge.EndTime
+		For Each ringSetNode As Node In Me.Nodes
+			If ringSetNode.Expanded Then
+				For Each ringNode As Node In ringSetNode.Nodes
+					If ringNode.Expanded Then
+						For Each rowNode As Node In ringNode.Nodes
+							If TypeOf rowNode Is BlastChargeRow Then
+								Dim chargeRow As BlastChargeRow = DirectCast(rowNode, BlastChargeRow)
+								timeScaleMin = Math.Min(timeScaleMin, chargeRow.Charge.StartTime)
+								Dim endTime = chargeRow.Charge.EndTime
 								If Not Double.IsNaN(endTime) Then
 									timeScaleMax = Math.Max(timeScaleMax, endTime)
 								End If
-								For Each primer In ElectricStarterRow.Charge.primingPoints
+								For Each primer In chargeRow.Charge.primingPoints
 									' When primer time is NaN, charge start time is returned above
 									timeScaleMax = Math.Max(timeScaleMax, primer.PrimeTime)
 								Next
 							End If
-							If TypeOf node3 Is BlastSlotDeckRow Then
-								Dim slotDeckRow As BlastSlotDeckRow = DirectCast(node3, BlastSlotDeckRow)
+							If TypeOf rowNode Is BlastSlotDeckRow Then
+								Dim slotDeckRow As BlastSlotDeckRow = DirectCast(rowNode, BlastSlotDeckRow)
 								For Each deckCharge In slotDeckRow.SlotDeck.Charges
 									timeScaleMin = Math.Min(timeScaleMin, deckCharge.StartTime)
 									Dim endTime = deckCharge.EndTime
@@ -233,11 +233,11 @@ Partial Public Class BlastTimingControl
 									Next
 								Next
 							End If
-						Next node3
+						Next rowNode
 					End If
-				Next node2
+				Next ringNode
 			End If
-		Next node1
+		Next ringSetNode
 
 		If Double.IsInfinity(timeScaleMin) Then
 			TimingCostColumn.Text = My.Resources.UI_Strings.str_Timing
@@ -290,9 +290,9 @@ Partial Public Class BlastTimingControl
 				If ringSetNode.Expanded Then
 					lastExpandedRingSets.Add(DirectCast(ringSetNode.Tag, RingSet))
 				End If
-				For Each node2 As Node In ringSetNode.Nodes
-					If node2.Expanded Then
-						lastExpandedRingEntities.Add(DirectCast(node2.Tag, RingEntity))
+				For Each ringNode As Node In ringSetNode.Nodes
+					If ringNode.Expanded Then
+						lastExpandedRingEntities.Add(DirectCast(ringNode.Tag, RingEntity))
 					End If
 				Next
 			Next
@@ -303,9 +303,9 @@ Partial Public Class BlastTimingControl
 				If lastExpandedRingSets.Contains(DirectCast(ringSetNode.Tag, RingSet)) Then
 					ringSetNode.Expanded = True
 				End If
-				For Each node2 As Node In ringSetNode.Nodes
-					If lastExpandedRingEntities.Contains(DirectCast(node2.Tag, RingEntity)) Then
-						node2.Expanded = True
+				For Each ringNode As Node In ringSetNode.Nodes
+					If lastExpandedRingEntities.Contains(DirectCast(ringNode.Tag, RingEntity)) Then
+						ringNode.Expanded = True
 					End If
 				Next
 			Next
@@ -361,10 +361,10 @@ Partial Public Class BlastTimingControl
 					ring2D.Meshes = Me._meshes
 				End If
 				Me._2dRings.Add(ring2D)
-				Dim node2 = New BlastRingRow(ringOnly.Id, My.Resources.ring_16x16, ring2D, False)
+				Dim ringRow = New BlastRingRow(ringOnly.Id, My.Resources.ring_16x16, ring2D, False)
 
-				setNode.Nodes.Add(node2)
-				node2.Tag = entity
+				setNode.Nodes.Add(ringRow)
+				ringRow.Tag = entity
 
 				For i = 0 To ringOnly.Holes.Count - 1
 					Dim ringHole = ringOnly.Holes(i)
@@ -379,7 +379,7 @@ Partial Public Class BlastTimingControl
 						End If
 						Dim chargeRow = New BlastChargeRow(id, holeCharge, Me)
 						isEmptyHole = False
-						node2.Nodes.Add(chargeRow)
+						ringRow.Nodes.Add(chargeRow)
 					Next
 
 					' Slot.Index is 1-based against Holes, so deck rows follow the rows of the
@@ -388,12 +388,12 @@ Partial Public Class BlastTimingControl
 						ringOnly.Slot.Index = i + 1 Then
 						For Each deck In ringOnly.Slot.Decks.Where(Function(d) d.BlastId = _blastId)
 							Dim slotDeckRow = New BlastSlotDeckRow(ringOnly.Slot.Id, deck, Me)
-							node2.Nodes.Add(slotDeckRow)
+							ringRow.Nodes.Add(slotDeckRow)
 
 							For Each deckCharge In deck.Charges.Where(Function(c) c.BlastId = _blastId)
 								Dim chargeRow = New BlastChargeRow(deckCharge.Hole.Id, deckCharge, Me)
 								chargeRow.SetImage(My.Resources.slot_pattern_16x16)
-								node2.Nodes.Add(chargeRow)
+								ringRow.Nodes.Add(chargeRow)
 							Next
 						Next
 					End If
@@ -405,18 +405,18 @@ Partial Public Class BlastTimingControl
 					ringOnly.Slot IsNot Nothing Then
 					For Each deck In ringOnly.Slot.Decks.Where(Function(d) d.BlastId = _blastId)
 						Dim slotDeckRow = New BlastSlotDeckRow(ringOnly.Slot.Id, deck, Me)
-						node2.Nodes.Add(slotDeckRow)
+						ringRow.Nodes.Add(slotDeckRow)
 						For Each deckCharge In deck.Charges.Where(Function(c) c.BlastId = _blastId)
 							Dim slotChargeRow As BlastChargeRow
 							slotChargeRow = New BlastChargeRow(deckCharge.Hole.Id, deckCharge, Me)
 							slotChargeRow.SetImage(My.Resources.slot_pattern_16x16)
-							node2.Nodes.Add(slotChargeRow)
+							ringRow.Nodes.Add(slotChargeRow)
 						Next
 					Next
 				End If
 
 				If entity Is Me._selectedRing Then
-					node2.Expanded = True
+					ringRow.Expanded = True
 				End If
 
 				' Should increase the number of spacers in each ring
@@ -425,7 +425,7 @@ Partial Public Class BlastTimingControl
 					For i = 0 To count - 1
 						Dim spacerRow = New BlastSpacerRow(Me)
 						spacerRow.Tag = Me
-						node2.Nodes.Add(spacerRow)
+						ringRow.Nodes.Add(spacerRow)
 					Next
 				End If
 
