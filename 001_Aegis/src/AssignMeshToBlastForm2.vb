@@ -360,20 +360,20 @@ Partial Public Class AssignMeshToBlastForm2
 
     Private Sub UpdateLayout(ByVal showProgressBar As Boolean, Optional errors As Boolean = False, Optional texts As String = Nothing)
 
-        Dim calcHeight As Integer
-        Dim calcHeight2 As Integer
-        Dim calcHeight3 As Integer
+        Dim maxHeight As Integer
+        Dim minHeight As Integer
+        Dim progressHeight As Integer
 
         ' Sizes are scaled from 96 DPI. At 144 DPI the scale is 1.5, so 198 becomes 297.
-        calcHeight = Convert.ToInt32(Me.MaximumSize.Height * Me.getFormScale())
-        calcHeight2 = Convert.ToInt32(Me.MinimumSize.Height * Me.getFormScale())
-        calcHeight3 = Convert.ToInt32(198.0F * Me.getFormScale())
+        maxHeight = Convert.ToInt32(Me.MaximumSize.Height * Me.getFormScale())
+        minHeight = Convert.ToInt32(Me.MinimumSize.Height * Me.getFormScale())
+        progressHeight = Convert.ToInt32(198.0F * Me.getFormScale())
 
         If showProgressBar Then
             Me.ProgressBar1.Visible = True
             Me.WarningLabel1.Visible = False
 
-            Me.Height = calcHeight3
+            Me.Height = progressHeight
 
         ElseIf texts IsNot Nothing Then
             Me.ProgressBar1.Visible = False
@@ -384,12 +384,12 @@ Partial Public Class AssignMeshToBlastForm2
             Me.WarningLabel1.ImageTextSpacing = 5
             Me.WarningLabel1.ImageSizing = NotificationLabel.ImageSize.Medium
 
-            Me.Height = calcHeight
+            Me.Height = maxHeight
 
         Else
             Me.WarningLabel1.Visible = False
             Me.ProgressBar1.Visible = False
-            Me.Height = calcHeight2
+            Me.Height = minHeight
 
         End If
 

@@ -297,13 +297,13 @@ Partial Public Class BreakStepControl
         ' being offered in the dialog.
         filename = Paths.MakeSafeFilename(filename, "_"c)
 
-        Dim fileName2 As String
-        fileName2 = Common.UserPrompts.SaveFileDialogPrompt(Nothing, "Select File to save table to", String.Format("CSV (*{0})|*{0}", ProjectConstants.DelimitedFileExtension), filename)
+        Dim savePath As String
+        savePath = Common.UserPrompts.SaveFileDialogPrompt(Nothing, "Select File to save table to", String.Format("CSV (*{0})|*{0}", ProjectConstants.DelimitedFileExtension), filename)
         ' A cancelled dialog returns an empty name, and then nothing is written.
-        If String.IsNullOrEmpty(fileName2) Then Exit Sub
+        If String.IsNullOrEmpty(savePath) Then Exit Sub
         ' The file is comma-delimited, while the copy buttons use tab or semicolon.
         Dim sb = break_table_to_delimiter_string(System.Convert.ToChar(","))
-        System.IO.File.WriteAllText(fileName2, sb.ToString())
+        System.IO.File.WriteAllText(savePath, sb.ToString())
     End Sub
     Private Sub copy_results_clipboard(delimiter_char As Char)
         Dim b = get_results_string(delimiter_char)

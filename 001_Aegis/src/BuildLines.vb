@@ -319,18 +319,18 @@ Public Class BuildLines
     End Sub
 
     Private Sub delete_selected_lines()
-        Dim selectedpolyline1 As AegisPath
+        Dim selectedPath As AegisPath
 
         If PolylineGrid.SelectedElementsCount() = 0 Then Exit Sub
 
         For Each selectedpolyline In PolylineGrid.SelectedElements
 
-            selectedpolyline1 = selectedpolyline
-            _constructed_lines.Remove(selectedpolyline1)
+            selectedPath = selectedpolyline
+            _constructed_lines.Remove(selectedPath)
 
             ' Removing from both collections takes the line out of the project as well as the
             ' grid. Only lines built in this dialog session are listed.
-            _global.ActiveProject.CADPaths.Remove(selectedpolyline1)
+            _global.ActiveProject.CADPaths.Remove(selectedPath)
         Next
 
         create_polyline_grid_rows(_constructed_lines)

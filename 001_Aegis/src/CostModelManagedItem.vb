@@ -252,9 +252,9 @@ Public Class CostModelManagedItem
                     CostRule)
                 If rule IsNot Nothing Then CostModelItem.CostRules.Remove(rule)
             ElseIf TypeOf elem Is DevComponents.DotNetBar.SuperGrid.GridCell Then
-                Dim rule2 As CostRule = TryCast(
+                Dim rule As CostRule = TryCast(
                     DirectCast(elem, DevComponents.DotNetBar.SuperGrid.GridCell).GridRow.DataItem, CostRule)
-                If rule2 IsNot Nothing Then CostModelItem.CostRules.Remove(rule2)
+                If rule IsNot Nothing Then CostModelItem.CostRules.Remove(rule)
             End If
         Next
     End Sub

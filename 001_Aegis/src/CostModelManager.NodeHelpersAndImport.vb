@@ -163,14 +163,14 @@ Partial Public Class CostModelManager
                 foundNode = node
             Else
                 For Each childNode As Object In node.Nodes
-                    Dim childNode1 As Node = TryCast(childNode, Node)
+                    Dim child As Node = TryCast(childNode, Node)
 
-                    If childNode1 Is Nothing Then
+                    If child Is Nothing Then
                         Continue For
                     End If
 
-                    If TypeOf childNode1.Tag Is String Then
-                        foundNode = SelectPathNodes(selectedPath, childNode1)
+                    If TypeOf child.Tag Is String Then
+                        foundNode = SelectPathNodes(selectedPath, child)
 
                         If foundNode IsNot Nothing Then
                             ' We found the child node with the given path, so we can return it.
@@ -191,14 +191,14 @@ Partial Public Class CostModelManager
             Dim folderNode As Node = SelectPathNodes(selectedPath, costModelsNode)
 
             For Each childNode As Object In folderNode.Nodes
-                Dim childNode1 As Node = TryCast(childNode, Node)
+                Dim child As Node = TryCast(childNode, Node)
 
-                If childNode1 IsNot Nothing Then
-                    Dim managedItem = TryCast(childNode1.Tag, CostModelManagedItem)
+                If child IsNot Nothing Then
+                    Dim managedItem = TryCast(child.Tag, CostModelManagedItem)
 
                     ' The file match is exact and case-sensitive, unlike the folder search.
                     If managedItem IsNot Nothing AndAlso String.Equals(managedItem.Filename, selectedPath) Then
-                        foundNode = childNode1
+                        foundNode = child
                         Exit For
                     End If
                 End If
@@ -212,18 +212,18 @@ Partial Public Class CostModelManager
         Dim costModelManagedItem As CostModelManagedItem
 
         For Each childNode As Object In selectedNode.Nodes
-            Dim childNode1 As Node = TryCast(childNode, Node)
+            Dim child As Node = TryCast(childNode, Node)
 
-            If childNode1 Is Nothing Then
+            If child Is Nothing Then
                 Continue For
             End If
 
             ' Folders are walked depth first, so every managed item in the whole subtree is saved.
-            If TypeOf childNode1.Tag Is String Then
-                SaveChildNodes(childNode1)
+            If TypeOf child.Tag Is String Then
+                SaveChildNodes(child)
             End If
 
-            costModelManagedItem = TryCast(childNode1.Tag, CostModelManagedItem)
+            costModelManagedItem = TryCast(child.Tag, CostModelManagedItem)
 
             If costModelManagedItem IsNot Nothing Then
                 costModelManagedItem.Save()
@@ -236,21 +236,21 @@ Partial Public Class CostModelManager
         Dim result As New List(Of Node)
 
         For Each childNode As Object In selectedNode.Nodes
-            Dim childNode1 As Node = TryCast(childNode, Node)
+            Dim child As Node = TryCast(childNode, Node)
 
-            If childNode1 Is Nothing Then
+            If child Is Nothing Then
                 Continue For
             End If
 
             ' Collects file nodes from all nested folders. The popup uses this to count the files
             ' under a selected folder.
-            If TypeOf childNode1.Tag Is String Then
-                Dim foundNodes As List(Of Node) = GetFileNodes(childNode1)
+            If TypeOf child.Tag Is String Then
+                Dim foundNodes As List(Of Node) = GetFileNodes(child)
                 result.AddRange(foundNodes)
             End If
 
-            If TypeOf childNode1.Tag Is CostModelManagedItem Then
-                result.Add(childNode1)
+            If TypeOf child.Tag Is CostModelManagedItem Then
+                result.Add(child)
             End If
         Next
 

@@ -160,8 +160,8 @@ Public Class CostModelSupergrid
     ''' make another row a duplicate or clear one.
     ''' </summary>
     Private Sub OnDataSourceCollectionChangedHandler(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim errCol1 As Boolean
-        Dim errCol2 As Boolean
+        Dim isDuplicate As Boolean
+        Dim hasNoName As Boolean
         Dim rowErrorColor As Color
         ' Only set when the data source is a BindingList(Of CostRule); with any other source no
         ' row is flagged.
@@ -176,15 +176,15 @@ Public Class CostModelSupergrid
                         Dim comp As New CompareCostRules
                         ' The count includes r itself, so more than one match means another rule
                         ' matches it.
-                        errCol1 = _rules.Where(Function(x) comp.Equals(r, x)).Count > 1
-                        errCol2 = String.IsNullOrWhiteSpace(r.Name) OrElse String.IsNullOrEmpty(r.Name)
+                        isDuplicate = _rules.Where(Function(x) comp.Equals(r, x)).Count > 1
+                        hasNoName = String.IsNullOrWhiteSpace(r.Name) OrElse String.IsNullOrEmpty(r.Name)
                         ' Cleared first, so a row whose error has gone loses its old message.
                         gr.InfoText = String.Empty
-                        If errCol1 Then gr.InfoText = My.Resources.UI_Strings.str_The_cost_rule_must_have_unique_name
+                        If isDuplicate Then gr.InfoText = My.Resources.UI_Strings.str_The_cost_rule_must_have_unique_name
                         ' When both checks fail, the empty-name message replaces the duplicate
                         ' message.
-                        If errCol2 Then gr.InfoText = My.Resources.UI_Strings.str_The_cost_rule_must_not_have_an_empty
-                        gr.RowStyles.Default.RowHeaderStyle.InfoRowImage = If((errCol1 Or errCol2), My.Resources.error_red_small_16x16, Nothing)
+                        If hasNoName Then gr.InfoText = My.Resources.UI_Strings.str_The_cost_rule_must_not_have_an_empty
+                        gr.RowStyles.Default.RowHeaderStyle.InfoRowImage = If((isDuplicate Or hasNoName), My.Resources.error_red_small_16x16, Nothing)
 
                         For Each gc As GridCell In gr.Cells
                             If Not gc Is Nothing Then
@@ -192,7 +192,7 @@ Public Class CostModelSupergrid
                                     ' The error colour is fetched per row from its row index, so
                                     ' each Name cell gets its own row's tint.
                                     rowErrorColor = CalteNor.StromaGrid.GetRowErrorColor(gr.RowIndex, True)
-                                    If errCol1 OrElse errCol2 Then
+                                    If isDuplicate OrElse hasNoName Then
                                         gc.CellStyles.Default.Background.Color1 = rowErrorColor
                                     Else
                                         ' An empty Color drops the error tint set by an earlier
