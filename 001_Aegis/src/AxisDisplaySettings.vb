@@ -266,7 +266,7 @@ Public Class AxisDisplaySettings
         Set(value As String)
             ' The shared String.Equals treats Nothing and "" as different, so switching between
             ' them raises a change. Write stores both the same way.
-            If [String].Equals(value, Me._LabelPrefix) Then Return
+            If String.Equals(value, Me._LabelPrefix) Then Return
             Me._LabelPrefix = value
             Me.OnPropertyChanged("LabelPrefix")
         End Set
@@ -279,7 +279,7 @@ Public Class AxisDisplaySettings
             Return Me._LabelSuffix
         End Get
         Set(value As String)
-            If [String].Equals(value, Me._LabelSuffix) Then Return
+            If String.Equals(value, Me._LabelSuffix) Then Return
             Me._LabelSuffix = value
             Me.OnPropertyChanged("LabelSuffix")
         End Set
@@ -356,7 +356,7 @@ Public Class AxisDisplaySettings
     Public Overrides Function Equals(obj As Object) As Boolean
         If (Me Is obj) Then
             Return True
-        ElseIf (obj Is Nothing OrElse Not obj.[GetType]().Equals(Me.[GetType]())) Then
+        ElseIf (obj Is Nothing OrElse Not obj.GetType().Equals(Me.GetType())) Then
             Return False
         Else
             Dim other = DirectCast(obj, AxisDisplaySettings)
@@ -384,9 +384,9 @@ Public Class AxisDisplaySettings
                 Return False
             ElseIf (Not Object.Equals(Me.LabelTextStyle, other.LabelTextStyle)) Then
                 Return False
-            ElseIf (Not [String].Equals(Me.LabelPrefix, other.LabelPrefix)) Then
+            ElseIf (Not String.Equals(Me.LabelPrefix, other.LabelPrefix)) Then
                 Return False
-            ElseIf (Not [String].Equals(Me.LabelSuffix, other.LabelSuffix)) Then
+            ElseIf (Not String.Equals(Me.LabelSuffix, other.LabelSuffix)) Then
                 Return False
             ElseIf (Me.ShowGridLabels <> other.ShowGridLabels) Then
                 Return False
@@ -415,7 +415,7 @@ Public Class AxisDisplaySettings
         version_number = binary_reader.ReadInt32()
         ' The version is checked before any field is read. A version below 1 reads nothing
         ' further.
-        calmeZo.Utilities.Serialization.Binary.VersionHelpers.CheckVersion(VERSION, version_number, Me.[GetType]().Name)
+        calmeZo.Utilities.Serialization.Binary.VersionHelpers.CheckVersion(VERSION, version_number, Me.GetType().Name)
         If (version_number >= 1) Then
             Me.StepSize = binary_reader.ReadDouble()
             Me.MajorStep = binary_reader.ReadDouble()
@@ -477,12 +477,12 @@ Public Class AxisDisplaySettings
         Me.MajorLineStyle.Write(outputStream, saveAsReleaseVersion)
         Me.AxisLineStyle.Write(outputStream, saveAsReleaseVersion)
         ' Nothing and "" both write False with no string, so neither case stores string data.
-        binary_writer.Write(Not [String].IsNullOrEmpty(Me.LabelPrefix))
-        If Not [String].IsNullOrEmpty(Me.LabelPrefix) Then
+        binary_writer.Write(Not String.IsNullOrEmpty(Me.LabelPrefix))
+        If Not String.IsNullOrEmpty(Me.LabelPrefix) Then
             binary_writer.Write(Me.LabelPrefix)
         End If
-        binary_writer.Write(Not [String].IsNullOrEmpty(Me.LabelSuffix))
-        If Not [String].IsNullOrEmpty(Me.LabelSuffix) Then
+        binary_writer.Write(Not String.IsNullOrEmpty(Me.LabelSuffix))
+        If Not String.IsNullOrEmpty(Me.LabelSuffix) Then
             binary_writer.Write(Me.LabelSuffix)
         End If
         Me.LabelTextStyle.Write(outputStream, saveAsReleaseVersion)

@@ -59,7 +59,7 @@ Public Class BreakTonnagesBarChart
         serie_point.Add(New DevComponents.DotNetBar.Charts.SeriesPoint(My.Resources.UI_Strings.str_Maximum3, convertTon(data.MaximumBreakTonnage)))
         Dim serie As New DevComponents.DotNetBar.Charts.ChartSeries(name)
         serie.BarFillRange = BarFillRange.Point
-        serie.BarShadingEnabled = Tbool.[False]
+        serie.BarShadingEnabled = Tbool.False
         serie.SeriesType = SeriesType.Bar
         serie.SeriesPoints = serie_point
         serie.ShowInLegend = True
@@ -90,7 +90,7 @@ Public Class BreakTonnagesBarChart
 
         Dim serie As New DevComponents.DotNetBar.Charts.ChartSeries(name)
         serie.BarFillRange = BarFillRange.Point
-        serie.BarShadingEnabled = Tbool.[False]
+        serie.BarShadingEnabled = Tbool.False
         serie.SeriesType = SeriesType.Bar
         serie.SeriesPoints = serie_point
         serie.ShowInLegend = True
@@ -116,7 +116,7 @@ Public Class BreakTonnagesBarChart
         serie_point.Add(New DevComponents.DotNetBar.Charts.SeriesPoint(My.Resources.UI_Strings.str_ThreeSigmaDeviation, convertLen(data(4))))
         Dim serie As New DevComponents.DotNetBar.Charts.ChartSeries(name)
         serie.BarFillRange = BarFillRange.Point
-        serie.BarShadingEnabled = Tbool.[False]
+        serie.BarShadingEnabled = Tbool.False
         serie.SeriesType = SeriesType.Bar
         serie.SeriesPoints = serie_point
         serie.ShowInLegend = True
@@ -140,7 +140,7 @@ Public Class BreakTonnagesBarChart
 
         Dim serie As New DevComponents.DotNetBar.Charts.ChartSeries(name)
         serie.BarFillRange = BarFillRange.Point
-        serie.BarShadingEnabled = Tbool.[False]
+        serie.BarShadingEnabled = Tbool.False
         serie.SeriesType = SeriesType.Bar
         serie.SeriesPoints = serie_point
         serie.ShowInLegend = True

@@ -125,21 +125,21 @@ Partial Public Class ChargeDiametersGrid
                 ' value it stays editable.
                 If surveyedConnection.DetonationVelocityDataSet.DataValues.Count > 1 Then
                     cell.ReadOnly = True
-                    cell.CellStyles.[Default].Background = New DevComponents.DotNetBar.SuperGrid.Style.Background(CalteNor.StromaGrid.GetRowReadOnlyColor(row.FullIndex, False))
+                    cell.CellStyles.Default.Background = New DevComponents.DotNetBar.SuperGrid.Style.Background(CalteNor.StromaGrid.GetRowReadOnlyColor(row.FullIndex, False))
                 Else
                     cell.ReadOnly = False
-                    cell.CellStyles.[Default].Background = Nothing
+                    cell.CellStyles.Default.Background = Nothing
                 End If
 
                 ' Values below 0.001 count as missing. For example, a diameter of 0 shades the
                 ' whole row in the error colour.
                 If surveyedConnection.DetonationVelocity < 0.001 OrElse surveyedConnection.ChargeDiameter < 0.001 Then
 
-                    row.CellStyles.[Default].Background = New DevComponents.DotNetBar.SuperGrid.Style.Background(CalteNor.StromaGrid.GetRowErrorColor(row.FullIndex, False))
+                    row.CellStyles.Default.Background = New DevComponents.DotNetBar.SuperGrid.Style.Background(CalteNor.StromaGrid.GetRowErrorColor(row.FullIndex, False))
 
                 Else
 
-                    row.CellStyles.[Default].Background = Nothing
+                    row.CellStyles.Default.Background = Nothing
 
                 End If
 

@@ -269,7 +269,7 @@ Public Class ChargeGridBindingRow
         SetExplosiveID(If(AssociatedCharge?.Explosive Is Nothing, String.Empty, AssociatedCharge.Explosive.ExplosiveID.ToString()))
 
         ' Toe maps to the charge's To end and collar to its From end.
-        SetChargeToe(If(AssociatedCharge Is Nothing, Double.NaN, AssociatedCharge.[To]))
+        SetChargeToe(If(AssociatedCharge Is Nothing, Double.NaN, AssociatedCharge.To))
         SetChargeCollar(If(AssociatedCharge Is Nothing, Double.NaN, AssociatedCharge.From))
         SetLength(If(AssociatedCharge Is Nothing, Double.NaN, AssociatedCharge.length))
     End Sub

@@ -130,14 +130,14 @@ Public Class ColourOptions
         End Select
     End Sub
 
-    Private Sub Object_PropertyChanged_HoleScale(ByVal [Object] As Object, ByVal e As UUBase.Common.BindingList.PropertyNotificationEventArgs)
+    Private Sub Object_PropertyChanged_HoleScale(ByVal sender As Object, ByVal e As UUBase.Common.BindingList.PropertyNotificationEventArgs)
         Dim baseValue As Single
         baseValue = CSng(e.NewValue)
         If HoleScaleTextBox.Value = baseValue Then Exit Sub
         HoleScaleTextBox.Value = baseValue
     End Sub
 
-    Private Sub Object_PropertyChanged_HoleLineStyle(ByVal [Object] As Object, ByVal e As UUBase.Common.BindingList.PropertyNotificationEventArgs)
+    Private Sub Object_PropertyChanged_HoleLineStyle(ByVal sender As Object, ByVal e As UUBase.Common.BindingList.PropertyNotificationEventArgs)
         Dim baseValue As System.Drawing.Drawing2D.DashStyle
         ' NewValue is an Object, so it is converted through Integer to reach the enum.
         baseValue = CType(CInt(e.NewValue), System.Drawing.Drawing2D.DashStyle)

@@ -186,7 +186,7 @@ Public Class CustomVariablesControl
     End Sub
 
     Public Sub DiscardInvalidRows()
-        Dim invalidGroupNames As List(Of String) = Variables.Where(Function(item) Not String.IsNullOrEmpty(item.Name)).GroupBy(Function(item) item.Name.ToLowerInvariant).Where(Function(grouping) grouping.Count() > 1).[Select](Function(grouping) grouping.Key).ToList()
+        Dim invalidGroupNames As List(Of String) = Variables.Where(Function(item) Not String.IsNullOrEmpty(item.Name)).GroupBy(Function(item) item.Name.ToLowerInvariant).Where(Function(grouping) grouping.Count() > 1).Select(Function(grouping) grouping.Key).ToList()
 
         For Each variable As CustomVariable In Variables.ToList()
             ' Stricter than the highlighting: blank-name rows are removed even with an empty
