@@ -135,7 +135,7 @@ Partial Public Class AssignMeshToBlastForm2
                 ' This grid reuses the pre-blast origin and X, Y and Z resolution, so both grids
                 ' can be compared cell by cell below. It holds only the break mesh.
                 rockDefinitionBlast = New UUBase.FragmentationCalculation.VoxelRockDefinition(voxelSize, New UUBase.Common.Math.Geometry.Point3(rockDefinitionPreBlast.X0, rockDefinitionPreBlast.Y0, rockDefinitionPreBlast.Z0), rockDefinitionPreBlast.XRes, rockDefinitionPreBlast.YRes, rockDefinitionPreBlast.ZRes, {breakMesh}, {})
-                Me.UpdateProgress(CType(context, Threading.SynchronizationContext), My.Resources.UI_Strings.str_Computing_post_blast_volumes, 50)
+                Me.UpdateProgress(context, My.Resources.UI_Strings.str_Computing_post_blast_volumes, 50)
                 ' Post-blast progress runs from 50 to 80 percent.
                 AddHandler rockDefinitionBlast.SliceComputed, Sub(slice) Me.UpdateProgress(context, My.Resources.UI_Strings.str_Computing_post_blast_volumes1, CInt(50 + 30 * (slice + 1) / rockDefinitionBlast.YRes))
 
@@ -148,7 +148,7 @@ Partial Public Class AssignMeshToBlastForm2
                     approxResolution = UUBase.Common.Math.Rounding.GetRoundingToNearestOne().Round(converter.ConvertFromBase(approxResolution))
                 End If
 
-                CType(context, Threading.SynchronizationContext).Post(Sub()
+                context.Post(Sub()
                                                                           Dim toolTip As String
                                                                           toolTip = String.Format(My.Resources.UI_Strings.str_The_mesh_resolution_is_too_small_to)
 
@@ -172,7 +172,7 @@ Partial Public Class AssignMeshToBlastForm2
             For slice As Integer = 0 To rockDefinitionPreBlast.YRes - 1
                 ' Comparison progress runs from 80 percent towards 100. Slice is used without +1,
                 ' so the last slice of 100 reports 99.
-                Me.UpdateProgress(CType(context, Threading.SynchronizationContext), My.Resources.UI_Strings.str_Comparing_volumes, CInt(80 + 20 * slice / rockDefinitionBlast.YRes))
+                Me.UpdateProgress(context, My.Resources.UI_Strings.str_Comparing_volumes, CInt(80 + 20 * slice / rockDefinitionBlast.YRes))
 
                 Dim unpackSliceReference As Short(,) = rockDefinitionPreBlast.unpackSlice(slice)
                 Dim unpackSliceTarget As Short(,) = rockDefinitionBlast.unpackSlice(slice)
@@ -360,20 +360,20 @@ Partial Public Class AssignMeshToBlastForm2
 
     Private Sub UpdateLayout(ByVal showProgressBar As Boolean, Optional errors As Boolean = False, Optional texts As String = Nothing)
 
-        Dim calcHeight As Integer
-        Dim calcHeight2 As Integer
-        Dim calcHeight3 As Integer
+        Dim maxHeight As Integer
+        Dim minHeight As Integer
+        Dim progressHeight As Integer
 
         ' Sizes are scaled from 96 DPI. At 144 DPI the scale is 1.5, so 198 becomes 297.
-        calcHeight = Convert.ToInt32(Me.MaximumSize.Height * Me.getFormScale())
-        calcHeight2 = Convert.ToInt32(Me.MinimumSize.Height * Me.getFormScale())
-        calcHeight3 = Convert.ToInt32(198.0F * Me.getFormScale())
+        maxHeight = Convert.ToInt32(Me.MaximumSize.Height * Me.getFormScale())
+        minHeight = Convert.ToInt32(Me.MinimumSize.Height * Me.getFormScale())
+        progressHeight = Convert.ToInt32(198.0F * Me.getFormScale())
 
         If showProgressBar Then
             Me.ProgressBar1.Visible = True
             Me.WarningLabel1.Visible = False
 
-            Me.Height = calcHeight3
+            Me.Height = progressHeight
 
         ElseIf texts IsNot Nothing Then
             Me.ProgressBar1.Visible = False
@@ -384,12 +384,12 @@ Partial Public Class AssignMeshToBlastForm2
             Me.WarningLabel1.ImageTextSpacing = 5
             Me.WarningLabel1.ImageSizing = NotificationLabel.ImageSize.Medium
 
-            Me.Height = calcHeight
+            Me.Height = maxHeight
 
         Else
             Me.WarningLabel1.Visible = False
             Me.ProgressBar1.Visible = False
-            Me.Height = calcHeight2
+            Me.Height = minHeight
 
         End If
 
