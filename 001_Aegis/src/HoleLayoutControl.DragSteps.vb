@@ -92,29 +92,29 @@ Partial Public Class HoleLayoutControl
         Dim val As VectorF = VectorF.FromDifferenceOf(_renderer.screenTo2DModel(location.X, location.Y), _start)
         Dim point3 As Point3 = _startWorld + _renderer.Model2DToWorld(val)
         Dim point4 As Point3 = _selectedCharge.Hole.Polyline.getProjectedPointOf(point3)
-        Dim num As Double = _selectedCharge.Hole.Polyline.getProjectionComponent(point4)
-        Dim num2 As Double = 0
+        Dim newCollar As Double = _selectedCharge.Hole.Polyline.getProjectionComponent(point4)
+        Dim alternativeCollar As Double = 0
         ' If the requested collar is invalid, the returned alternative is used instead. NaN means
         ' there is no usable position, and the charge is left unchanged.
-        If Not _selectedCharge.TryGetValidCollar(num, num2, 0.001, 0, 0, 0.00001) Then
-            If Double.IsNaN(num2) Then Return
-            num = num2
+        If Not _selectedCharge.TryGetValidCollar(newCollar, alternativeCollar, 0.001, 0, 0, 0.00001) Then
+            If Double.IsNaN(alternativeCollar) Then Return
+            newCollar = alternativeCollar
         End If
-        _selectedCharge.UpdateCollar(num)
+        _selectedCharge.UpdateCollar(newCollar)
     End Sub
 
     Private Sub DragChargeToe(ByVal location As Point)
         Dim val As VectorF = VectorF.FromDifferenceOf(_renderer.screenTo2DModel(location.X, location.Y), _start)
         Dim point3 As Point3 = _startWorld + _renderer.Model2DToWorld(val)
         Dim point4 As Point3 = _selectedCharge.Hole.Polyline.getProjectedPointOf(point3)
-        Dim num As Double = _selectedCharge.Hole.Polyline.getProjectionComponent(point4)
-        Dim num2 As Double = 0
+        Dim newToe As Double = _selectedCharge.Hole.Polyline.getProjectionComponent(point4)
+        Dim alternativeToe As Double = 0
         ' Same fallback rule as for the collar: a NaN alternative leaves the toe unchanged.
-        If Not _selectedCharge.TryGetValidToe(num, num2, 0.001, 0, 0) Then
-            If Double.IsNaN(num2) Then Return
-            num = num2
+        If Not _selectedCharge.TryGetValidToe(newToe, alternativeToe, 0.001, 0, 0) Then
+            If Double.IsNaN(alternativeToe) Then Return
+            newToe = alternativeToe
         End If
-        _selectedCharge.UpdateToe(num)
+        _selectedCharge.UpdateToe(newToe)
     End Sub
 
     Private Sub DragPrimer(ByVal location As Point)
@@ -124,13 +124,13 @@ Partial Public Class HoleLayoutControl
         Dim point4 As Point3 = _holePoint.Charge.chargePolyline.getProjectedPointOf(point3)
         ' Position is counted back from the end of the charge polyline. For example, a length of
         ' 10 and a projection of 3 give 7. It is then clamped to 0..charge length.
-        Dim num As Double = _holePoint.Charge.chargePolyline.Length - _holePoint.Charge.chargePolyline.getProjectionComponent(point4)
-        num = System.Math.Max(0, System.Math.Min(num, _holePoint.Charge.length))
+        Dim primerPosition As Double = _holePoint.Charge.chargePolyline.Length - _holePoint.Charge.chargePolyline.getProjectionComponent(point4)
+        primerPosition = System.Math.Max(0, System.Math.Min(primerPosition, _holePoint.Charge.length))
         ' Small moves under 0.25 are ignored unless this primer is _selectedPrimer, so the primer does not
         ' jitter at drag start.
-        If _holePoint Is _selectedPrimer OrElse System.Math.Abs(_holePoint.relativePosition - num) > 0.25 Then
+        If _holePoint Is _selectedPrimer OrElse System.Math.Abs(_holePoint.relativePosition - primerPosition) > 0.25 Then
             _dragStepPending = True
-            _holePoint.relativePosition = num
+            _holePoint.relativePosition = primerPosition
             SelectedPrimer = _holePoint
             _ringEntity.PrimersManuallyChanged()
             showMouseAnnotation(LengthToString(_holePoint.Charge.Hole.getProjectionComponent(_holePoint.Charge.toe) - _holePoint.relativePosition))
@@ -145,7 +145,7 @@ Partial Public Class HoleLayoutControl
             distance = System.Math.Max(distance, deckLine.getProjectionComponentOf(_ringEntity.Ring.Slot.Decks(deckIndex + 1).Toe))
         End If
         ' The parameter is stored as the negated signed distance from the slot coordinate plane.
-        _selectedSlotDeck.CollarParameter = -CType(_ringEntity.Ring.Slot.Coordinates, Plane3).signedDistanceTo(deckLine.getPointAt(distance))
+        _selectedSlotDeck.CollarParameter = -_ringEntity.Ring.Slot.Coordinates.signedDistanceTo(deckLine.getPointAt(distance))
     End Sub
 
     Private Sub SetSlotDeckToe(ByVal distance As Double, ByVal deckLine As Line, ByVal deckIndex As Integer)
@@ -155,7 +155,7 @@ Partial Public Class HoleLayoutControl
         If (deckIndex > 0) Then
             distance = System.Math.Min(distance, deckLine.getProjectionComponentOf(_ringEntity.Ring.Slot.Decks(deckIndex - 1).Collar))
         End If
-        _selectedSlotDeck.ToeParameter = -CType(_ringEntity.Ring.Slot.Coordinates, Plane3).signedDistanceTo(deckLine.getPointAt(distance))
+        _selectedSlotDeck.ToeParameter = -_ringEntity.Ring.Slot.Coordinates.signedDistanceTo(deckLine.getPointAt(distance))
     End Sub
 
 
@@ -185,13 +185,13 @@ Partial Public Class HoleLayoutControl
             ' The first positive component is the nearest boundary crossing beyond the drag start.
             Dim point As Point3 = line.getPointAt(positiveComponents(0))
             ' The cursor's distance past that crossing becomes the slot hole length.
-            Dim num As Double = point3.distanceTo(point)
+            Dim slotHoleLength As Double = point3.distanceTo(point)
             Dim vector As Vector3 = line.Direction.crossProduct(plane.normal).norm()
             coords = New UUBase.Common.Math.Geometry.CoordinatePlane3(_startWorld, vector, plane.normal)
             Dim slot As New Slot(coords, _ringEntity.SlotParameters.SlotPattern.Id) With {
                 .Boundary = _ringEntity.SlotParameters.SlotPattern.Boundary
             }
-            If _ringSet.SlotModule.DrillSlotHolesToLength(slot, num, _ringEntity.SlotParameters, _ringEntity.Azimuth, If(_ringEntity.PivotingRegionIsManual, _ringEntity.PivotingRegion, Nothing), _ringEntity.UsePivotingRegionAsDrift, True) Then
+            If _ringSet.SlotModule.DrillSlotHolesToLength(slot, slotHoleLength, _ringEntity.SlotParameters, _ringEntity.Azimuth, If(_ringEntity.PivotingRegionIsManual, _ringEntity.PivotingRegion, Nothing), _ringEntity.UsePivotingRegionAsDrift, True) Then
                 ' The replacement slot keeps the old slot's index.
                 slot.Index = _ringEntity.Ring.Slot.Index
                 _ringEntity.Ring.Slot = slot
@@ -250,13 +250,13 @@ Partial Public Class HoleLayoutControl
     Private Sub DragDrillRange(ByVal action As ActionType, ByVal location As Point)
         If action = ActionType.DraggingDrillRange OrElse action = ActionType.DraggingDrillRangeControlPoint Then
             Dim val As VectorF = VectorF.FromDifferenceOf(_renderer.screenTo2DModel(location.X, location.Y), _start)
-            Dim val2 As Vector3 = _renderer.Model2DToWorld(val)
+            Dim worldOffset As Vector3 = _renderer.Model2DToWorld(val)
             If action = ActionType.DraggingDrillRange Then
                 ' The delta is applied to the region saved at drag start (_originalRegion), not the current
                 ' one, so moves do not accumulate.
-                _ringEntity.PivotingRegion = _originalRegion.Translate(val2)
+                _ringEntity.PivotingRegion = _originalRegion.Translate(worldOffset)
             Else
-                _ringEntity.PivotingRegion = _originalRegion.MoveControlPoint(_indexOfGlyph, val2)
+                _ringEntity.PivotingRegion = _originalRegion.MoveControlPoint(_indexOfGlyph, worldOffset)
             End If
             _ringSet.ReDrill(_ringEntity, Nothing, True, False)
         End If
