@@ -28,14 +28,11 @@ Public Class ProjectContext_RingsetCostsItemsTable
     Private _displayedUnit As CostModelTableItemHelper.DisplayedUnitType
 
     Protected Overloads Overrides Function GetHeader() As String()
-        Dim Threads As String()
         Dim arr As New List(Of String)
-        For ll As Integer = 0 To _headers.Count - 1
-            arr.Add(CType(_headers(ll), ProjectRingsetCostsTableHeader).getHeader(_project.Metric))
+        For i As Integer = 0 To _headers.Count - 1
+            arr.Add(CType(_headers(i), ProjectRingsetCostsTableHeader).getHeader(_project.Metric))
         Next
-        Threads = arr.ToArray()
-
-        Return Threads
+        Return arr.ToArray()
     End Function
 
     Protected Overloads Overrides Function getRows() As String()()
@@ -43,7 +40,7 @@ Public Class ProjectContext_RingsetCostsItemsTable
 
         Dim l As List(Of ScenarioCostItem)
 
-        Dim vvvv As New List(Of String())
+        Dim rows As New List(Of String())
 
         ' nulls or errors?
         errMsg = CostModelTableItemHelper.CheckErrors_projectContext(_project)
@@ -88,22 +85,22 @@ Public Class ProjectContext_RingsetCostsItemsTable
 
         For Each c As ScenarioCostItem In l
 
-            Dim aaa As String() = New String(_headers.Count - 1) {}
-            For ll As Integer = 0 To _headers.Count - 1
+            Dim row As String() = New String(_headers.Count - 1) {}
+            For i As Integer = 0 To _headers.Count - 1
                 ' Each row takes the currency symbol of its own scenario's cost model, so rows
                 ' from different scenarios can show different symbols.
-                aaa(ll) = CType(_headers(ll), ProjectRingsetCostsTableHeader).getValue(c, c.Scenario.CostsApplied.AppliedCostModel.CurrencySymbol)
+                row(i) = CType(_headers(i), ProjectRingsetCostsTableHeader).getValue(c, c.Scenario.CostsApplied.AppliedCostModel.CurrencySymbol)
             Next
 
-            vvvv.Add(aaa)
+            rows.Add(row)
 
         Next
 
-        If Not vvvv Is Nothing AndAlso vvvv.Count > 0 Then
+        If Not rows Is Nothing AndAlso rows.Count > 0 Then
             ' SortRows returning Nothing marks a failed sort, which is reported as an error row.
-            vvvv = Me.SortRows(vvvv, _headers.ToList(), Me.SortingColumns.ToList())
+            rows = Me.SortRows(rows, _headers.ToList(), Me.SortingColumns.ToList())
 
-            If vvvv Is Nothing Then
+            If rows Is Nothing Then
                 errMsg = My.Resources.UI_Strings.str_Error_during_sorting
             End If
 
@@ -113,7 +110,7 @@ Public Class ProjectContext_RingsetCostsItemsTable
         End If
 
         ' With no cost items this is an empty array, not an error.
-        Return vvvv.ToArray()
+        Return rows.ToArray()
     End Function
 
     Private Const _CURRENT_VERSION As Int32 = 2
