@@ -164,7 +164,7 @@ Public Class DashStyleComboBox
             Return DashStyle.Solid
         End If
 
-        Dim result = CType(0, DashStyle)
+        Dim result As DashStyle
         If [Enum].TryParse(Of System.Drawing.Drawing2D.DashStyle)(text, result) Then
             Return result
         Else

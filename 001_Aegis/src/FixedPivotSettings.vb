@@ -362,8 +362,7 @@ Public Class FixedPivotSettings
         y = GetCellValue(str_row(1), 0.0)
         z = GetCellValue(str_row(2), 0)
 
-        Dim row As GridRow = New GridRow(x, y, z)
-        Return row
+        Return New GridRow(x, y, z)
 
     End Function
     Private Function _GetCopiedCells_StringValues() As List(Of List(Of String))

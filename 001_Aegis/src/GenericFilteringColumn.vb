@@ -306,8 +306,7 @@ Public Class GenericFilteringColumn(Of TableField)
         ''' Limits the designer's Add button to creating this filter type.
         ''' </summary>
         Protected Overrides Function CreateNewItemTypes() As Type()
-            Dim types As Type() = New Type() {GetType(GenericFilteringColumn(Of TableField))}
-            Return types
+            Return New Type() {GetType(GenericFilteringColumn(Of TableField))}
         End Function
     End Class
 

@@ -265,8 +265,7 @@ Protected Overrides Function getRows() As String()()
         rows.Add(HoleTableRowModel.GetTotalRow(table_columns, custom_table_row_models, _project.Metric).ToArray())
     End If
 
-    Dim ret = rows.ToArray
-    Return ret
+    Return rows.ToArray
 
 End Function
 ''' <summary>

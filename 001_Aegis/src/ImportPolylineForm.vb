@@ -226,7 +226,6 @@ Public Class ImportPolylineForm
             End If
         End If
         ' The group is the file name. The caller clears it when the file gives only one path.
-        Dim pth = New AegisPath(points, color, name, filepath) With {.GroupName = fN}
-        Return pth
+        Return New AegisPath(points, color, name, filepath) With {.GroupName = fN}
     End Function
 End Class

@@ -51,8 +51,7 @@ Public Class PlanViewItemDisplaySettings
 
     Private Function GetDefaultRingMarkerLineDisplaySettings() As RingMarkerLineDisplaySettings
         ' Default ring marker lines are solid red, 2 units wide.
-        Dim settings As RingMarkerLineDisplaySettings = New RingMarkerLineDisplaySettings With {.DefaultRingStyle = New LineStyle2(Color.Red, 2.0!, Drawing2D.DashStyle.Solid), .StyleRingMarker = RingMarkerLineDisplaySettings.StyleRingMarkers.DefaultOption}
-        Return settings
+        Return New RingMarkerLineDisplaySettings With {.DefaultRingStyle = New LineStyle2(Color.Red, 2.0!, Drawing2D.DashStyle.Solid), .StyleRingMarker = RingMarkerLineDisplaySettings.StyleRingMarkers.DefaultOption}
     End Function
 
 
