@@ -24,19 +24,19 @@ Partial Public Class DebugForm
     ''' </summary>
     Private Function GetReportsSize(ByVal report As Report) As Long
         Using stream As New MemoryStream
-            report.Write(stream, CType(1000, calmeZo.Aegis.Base.Version))
+            report.Write(stream, calmeZo.Aegis.Base.Version.MostRecent)
             Return stream.Length
         End Using
     End Function
     Private Function GetReportPageSize(ByVal report As ReportPage) As Long
         Using stream As New MemoryStream
-            report.WriteToStream(stream, CType(1000, calmeZo.Aegis.Base.Version))
+            report.WriteToStream(stream, calmeZo.Aegis.Base.Version.MostRecent)
             Return stream.Length
         End Using
     End Function
     Private Function GetIReportItemSize(ByVal report As IReportItem) As Long
         Using stream As New MemoryStream
-            report.writeToStream(stream, CType(1000, calmeZo.Aegis.Base.Version))
+            report.writeToStream(stream, calmeZo.Aegis.Base.Version.MostRecent)
             Return stream.Length
         End Using
     End Function
@@ -226,7 +226,7 @@ Partial Public Class DebugForm
                 ' The layout is an Int32 count followed by each report in list order. The
                 ' read-back loop depends on this exact order.
                 For Each boReport In reportsB
-                    boReport.Write(zipStream3, CType(1000, calmeZo.Aegis.Base.Version))
+                    boReport.Write(zipStream3, calmeZo.Aegis.Base.Version.MostRecent)
                 Next
             End Using
             ' ToArray runs only after the GZipStream is disposed, because the final compressed

@@ -290,11 +290,11 @@ Public Class DetonatorByLegLengthAndDelayTable
         ' Release 71 writes version 2, 76 writes version 3, and 77 or later writes version 4;
         ' every other release, including 72 to 75, throws.
         Select Case saveAsReleaseVersion
-            Case CType(71, calmeZo.Aegis.Base.Version)
+            Case calmeZo.Aegis.Base.Version.Aegis_2021_2
                 WriteVersion2(outputStream, saveAsReleaseVersion)
-            Case CType(76, calmeZo.Aegis.Base.Version)
+            Case calmeZo.Aegis.Base.Version.Aegis_2021_3
                 WriteVersion3(outputStream, saveAsReleaseVersion)
-            Case Is >= CType(77, calmeZo.Aegis.Base.Version)
+            Case Is >= calmeZo.Aegis.Base.Version.Aegis_2022_1
                 WriteVersion4(outputStream, saveAsReleaseVersion)
             Case Else
                 Throw New calmeZo.Utilities.Serialization.Binary.VersionToWriteNotSupportedException(Me)
