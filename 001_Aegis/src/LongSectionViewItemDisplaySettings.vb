@@ -195,9 +195,9 @@ Public Class LongSectionViewItemDisplaySettings
         GridSettings.Load(p.GridSettings)
         ' Only the adjacent ring load is skipped when the source has none; the jump lands on the
         ' wireframe load, so the remaining settings are still copied.
-        If p.AdjacentRingSettings Is Nothing Then GoTo sao
+        If p.AdjacentRingSettings Is Nothing Then GoTo loadWireframeSettings
         If AdjacentRingSettings Is Nothing Then AdjacentRingSettings = p.AdjacentRingSettings.Clone Else AdjacentRingSettings.Load(p.AdjacentRingSettings)
-sao:
+loadWireframeSettings:
         If WireframeRenderSettings Is Nothing Then WireframeRenderSettings = p.WireframeRenderSettings?.Clone Else WireframeRenderSettings.Load(p.WireframeRenderSettings)
         If PolylineRenderSettings Is Nothing Then PolylineRenderSettings = p.PolylineRenderSettings?.Clone Else PolylineRenderSettings.Load(p.PolylineRenderSettings)
         If AnnotatedPointDisplaySettings Is Nothing Then AnnotatedPointDisplaySettings = p.AnnotatedPointDisplaySettings?.Clone Else AnnotatedPointDisplaySettings.Load(p.AnnotatedPointDisplaySettings)

@@ -434,7 +434,7 @@ Partial Public Class Main
 
     Private Sub HandleRingComboBoxSelectedIndexChanged(sender As Object, e As EventArgs) Handles ringComboBox.SelectedIndexChanged
 
-        ' Reference comparison: the selection is taken only while the active ring set is myz.
+        ' Reference comparison: the selection is taken only while the active ring set is mySelectedRingSet.
         If myu.ActiveProject.ActiveScenario.ActiveRingSet Is mySelectedRingSet Then
 
             If ringComboBox.SelectedItem IsNot Nothing Then

@@ -208,9 +208,9 @@ Public Class PerSequenceTableHeader
                     ' A null Detonator gives Nothing through ?., and GetValueOrDefault turns
                     ' that into False, so those priming points are skipped.
                     If (Not ((p.Detonator?.IsPyrotechnic)).GetValueOrDefault) Then Continue For
-                    Dim nums = p.Detonator.PyrotechnicDelays
+                    Dim delays = p.Detonator.PyrotechnicDelays
 
-                    For Each num In nums
+                    For Each delay In delays
                         ' CInt on NaN throws OverflowException, so an unset prime time must be
                         ' skipped before the comparison below.
                         If Double.IsNaN(p.PrimeTime) = True Then Continue For
@@ -218,10 +218,10 @@ Public Class PerSequenceTableHeader
                         ' gives 25), so a prime time matches a delay only to the millisecond.
                         ' The Contains check keeps each delay number once across all priming
                         ' points.
-                        If (CInt(p.PrimeTime * 1000) <> num.DelayTime OrElse del.Contains(num.DelayNumber) = True) Then Continue For
-                        del.Add(num.DelayNumber)
+                        If (CInt(p.PrimeTime * 1000) <> delay.DelayTime OrElse del.Contains(delay.DelayNumber) = True) Then Continue For
+                        del.Add(delay.DelayNumber)
 
-                    Next num
+                    Next delay
 
                 Next p
 
