@@ -63,13 +63,13 @@ Partial Public Class Main
             ' Ring stepping needs an active project, scenario and ring set; otherwise the key does
             ' nothing.
             If Me.myu.ActiveProject Is Nothing OrElse Me.myu.ActiveProject.ActiveScenario Is Nothing OrElse Me.myu.ActiveProject.ActiveScenario.ActiveRingSet Is Nothing Then Exit Sub
-            Dim set1 As RingSet = Me.myu.ActiveProject.ActiveScenario.ActiveRingSet
-            Dim ring As RingEntity = set1.SelectedRing
-            Dim nextring As RingEntity = RingsetActions.GetNextRing(set1, ring)
+            Dim ringSet As RingSet = Me.myu.ActiveProject.ActiveScenario.ActiveRingSet
+            Dim ring As RingEntity = ringSet.SelectedRing
+            Dim nextring As RingEntity = RingsetActions.GetNextRing(ringSet, ring)
             ' Wraps to the first ring when there is no next ring, so repeated PageUp cycles
             ' through the set.
-            If nextring Is Nothing Then nextring = set1.RingEntities.First
-            set1.SelectedRing = nextring
+            If nextring Is Nothing Then nextring = ringSet.RingEntities.First
+            ringSet.SelectedRing = nextring
         ElseIf e.KeyCode = Keys.G Then
             ' Tools that create or change data (G, D, M, W) are blocked in read-only mode; the
             ' display toggles (P, H, L, U) are not.
@@ -79,12 +79,12 @@ Partial Public Class Main
         ElseIf e.KeyCode = Keys.PageDown Then
             If Me.myu Is Nothing OrElse Me.myu.ActiveProject Is Nothing Then Exit Sub
             If Me.myu.ActiveProject.ActiveScenario Is Nothing OrElse Me.myu.ActiveProject.ActiveScenario.ActiveRingSet Is Nothing Then Exit Sub
-            Dim set1 As RingSet = Me.myu.ActiveProject.ActiveScenario.ActiveRingSet
-            Dim ring As RingEntity = set1.SelectedRing
-            Dim nextring As RingEntity = RingsetActions.GetPreviousRing(set1, ring)
+            Dim ringSet As RingSet = Me.myu.ActiveProject.ActiveScenario.ActiveRingSet
+            Dim ring As RingEntity = ringSet.SelectedRing
+            Dim nextring As RingEntity = RingsetActions.GetPreviousRing(ringSet, ring)
             ' Wraps to the last ring when there is no previous ring, mirroring PageUp.
-            If nextring Is Nothing Then nextring = set1.RingEntities.Last
-            set1.SelectedRing = nextring
+            If nextring Is Nothing Then nextring = ringSet.RingEntities.Last
+            ringSet.SelectedRing = nextring
         ElseIf e.KeyCode = Keys.P Then
             If Control.ModifierKeys = (Keys.Shift Or Keys.Control) Then
                 Me.myu.Theme.PlannedHoleOverlaySettings.ShowHoleOverlay = Not Me.myu.Theme.PlannedHoleOverlaySettings.ShowHoleOverlay

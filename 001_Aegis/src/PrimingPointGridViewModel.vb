@@ -102,21 +102,21 @@ Public Class PrimingPointGridViewModel
     ''' </summary>
     Public Property ShowTrailingZeros As Boolean
         Get
-            Dim test1 As Boolean = False
-            For Each t1 As BasicColumnDisplaySettings In (Me.Settings.ColumnSettings)
-                Dim decimal1 As DecimalColumnDisplaySettings = TryCast(t1, DecimalColumnDisplaySettings)
-                If decimal1 IsNot Nothing AndAlso t1.Visible AndAlso decimal1.DisplayTrailingZeros Then
-                    test1 = True
+            Dim anyShowsTrailingZeros As Boolean = False
+            For Each column As BasicColumnDisplaySettings In (Me.Settings.ColumnSettings)
+                Dim decimalColumn As DecimalColumnDisplaySettings = TryCast(column, DecimalColumnDisplaySettings)
+                If decimalColumn IsNot Nothing AndAlso column.Visible AndAlso decimalColumn.DisplayTrailingZeros Then
+                    anyShowsTrailingZeros = True
                     Exit For
                 End If
             Next
-            Return test1
+            Return anyShowsTrailingZeros
         End Get
         Set(value As Boolean)
-            For Each t1 As BasicColumnDisplaySettings In (Me.Settings.ColumnSettings)
-                Dim decimal1 As DecimalColumnDisplaySettings = TryCast(t1, DecimalColumnDisplaySettings)
-                If decimal1 IsNot Nothing Then
-                    decimal1.DisplayTrailingZeros = value
+            For Each column As BasicColumnDisplaySettings In (Me.Settings.ColumnSettings)
+                Dim decimalColumn As DecimalColumnDisplaySettings = TryCast(column, DecimalColumnDisplaySettings)
+                If decimalColumn IsNot Nothing Then
+                    decimalColumn.DisplayTrailingZeros = value
                 End If
             Next
         End Set

@@ -175,8 +175,8 @@ Public Class PrimingRuleGridController
         Dim pl_str = id.TrimEnd(" "c)
         If String.IsNullOrWhiteSpace(pl_str) Then Return Nothing
 
-        Dim int1 As Integer = pl_str.LastIndexOf("["c)
-        Dim int2 As Integer = pl_str.LastIndexOf("]"c)
+        Dim openBracket As Integer = pl_str.LastIndexOf("["c)
+        Dim closeBracket As Integer = pl_str.LastIndexOf("]"c)
 
         Dim pr As Primer
         Dim pr_n As String
@@ -184,11 +184,11 @@ Public Class PrimingRuleGridController
 
         ' The label is parsed as "name [id]" using the last bracket pair. The name ends one
         ' character before "[", which drops the separating space. For example, "Cap A [12]"
-        ' gives int1 = 6 and int2 = 9, so the name is "Cap A" and the id is 12. Both the name
+        ' gives openBracket = 6 and closeBracket = 9, so the name is "Cap A" and the id is 12. Both the name
         ' and the number must match.
-        If int1 > 0 AndAlso int2 >= 0 AndAlso int1 <> int2 AndAlso int1 <= int2 Then
-            pr_n = pl_str.Substring(0, int1 - 1)
-            If Integer.TryParse(pl_str.Substring(int1 + 1, int2 - int1 - 1), pr_id) Then
+        If openBracket > 0 AndAlso closeBracket >= 0 AndAlso openBracket <> closeBracket AndAlso openBracket <= closeBracket Then
+            pr_n = pl_str.Substring(0, openBracket - 1)
+            If Integer.TryParse(pl_str.Substring(openBracket + 1, closeBracket - openBracket - 1), pr_id) Then
                 If Primers Is Nothing OrElse Primers.Count = 0 Then Return Nothing
 
                 'now, find this instance
@@ -206,17 +206,17 @@ Public Class PrimingRuleGridController
         Dim pl_str = id.TrimEnd(" "c)
         If String.IsNullOrWhiteSpace(pl_str) Then Return Nothing
 
-        Dim int1 As Integer = pl_str.LastIndexOf("["c)
-        Dim int2 As Integer = pl_str.LastIndexOf("]"c)
+        Dim openBracket As Integer = pl_str.LastIndexOf("["c)
+        Dim closeBracket As Integer = pl_str.LastIndexOf("]"c)
 
         ' Parsing follows the same "name [id]" rule as GetPrimer. "Det B [3]" resolves to name
         ' "Det B" with DetonatorID 3.
-        If int1 <= 0 OrElse int2 < 0 OrElse int1 = int2 OrElse int1 > int2 Then Return Nothing
+        If openBracket <= 0 OrElse closeBracket < 0 OrElse openBracket = closeBracket OrElse openBracket > closeBracket Then Return Nothing
 
-        Dim dn_n As String = pl_str.Substring(0, int1 - 1)
+        Dim dn_n As String = pl_str.Substring(0, openBracket - 1)
 
         Dim dn_id As Integer
-        If Not Integer.TryParse(pl_str.Substring(int1 + 1, int2 - int1 - 1), dn_id) Then Return Nothing
+        If Not Integer.TryParse(pl_str.Substring(openBracket + 1, closeBracket - openBracket - 1), dn_id) Then Return Nothing
 
         If Detonators Is Nothing OrElse Detonators.Count = 0 Then Return Nothing
 
