@@ -196,7 +196,7 @@ Public Class GalleryBuilder2(Of T)
     ''' <summary>Adds a copy of the item to the gallery.</summary>
     Protected Overridable Sub cloneWidgetHandler(sender As Object, e As EventArgs)
         Dim tpl = DirectCast(DirectCast(sender, ButtonItem).Tag, Tuple(Of T, Object))
-        Dim copy = TryCast(CObj(tpl.Item1).Clone(), Object)
+        Dim copy = CObj(tpl.Item1).Clone()
         If TypeOf copy Is T Then _collection.Add(DirectCast(copy, T))
         OnOtherActionCompleted()
     End Sub

@@ -103,7 +103,7 @@ Public Class MuckPileTableItem_DEPRECATED
 
         ' Fields come in the order writeToStream puts them: colour, rock type, then context.
         ' Changing one side means changing the other and raising _CURRENT_VERSION.
-        _barColor = CType(reader, System.IO.BinaryReader).ReadColor()
+        _barColor = reader.ReadColor()
         _rockType = CType(reader.ReadInt32(), RockTypes)
         ' Version 1 data has no context field, so _context keeps its default value.
         If (version >= 2) Then

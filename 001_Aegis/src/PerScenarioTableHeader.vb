@@ -45,7 +45,7 @@ Public Class PerScenarioTableHeader
     ''' round, would not match.
     ''' </summary>
     Private Sub setConverter()
-        Select Case CType(ColumnValue, TableField)
+        Select Case ColumnValue
             Case TableField.BreakThroughCount,
                  TableField.ChargeCount,
                  TableField.DetonatorCount,
