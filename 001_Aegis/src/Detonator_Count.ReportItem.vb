@@ -136,8 +136,8 @@ Public Class DetonatorCountTable
             If _ring Is Nothing Then Return rows
             ' With a blast set, the ring's counts are limited to that blast's index. Otherwise the
             ' whole ring is counted.
-            Dim list As Dictionary(Of Detonator, Integer) = If(_blast Is Nothing, RingEntityCalculations.GetCountByDetonator(_ring), RingEntityCalculations.GetCountByDetonator(_ring, _blast.Index))
-            For Each kvp In list
+            Dim countByDetonator As Dictionary(Of Detonator, Integer) = If(_blast Is Nothing, RingEntityCalculations.GetCountByDetonator(_ring), RingEntityCalculations.GetCountByDetonator(_ring, _blast.Index))
+            For Each kvp In countByDetonator
                 rawData.Add(New Tuple(Of Detonator, Integer)(kvp.Key, kvp.Value))
                 total += kvp.Value
             Next

@@ -129,10 +129,10 @@ Public Class GalleryImageItem
         ' the canvas origin.
         gfx.TranslateTransform(-minX, -minY)
         Using e As IEnumerator(Of IReportItem) = GetEnumerator()
-            Dim obj As IReportItem
+            Dim reportItem As IReportItem
             While e.MoveNext()
-                obj = e.Current
-                obj.Draw(gfx)
+                reportItem = e.Current
+                reportItem.Draw(gfx)
             End While
         End Using
         gfx.Dispose()

@@ -74,10 +74,10 @@ Public Class LegendForm
         ' Entries are collected first and removed afterwards, so the selection is never changed
         ' while it is being enumerated. Selected rows without a legend entry are skipped.
         Dim toBeRemoved = New List(Of Legend.LegendEntry)
-        For Each obj As GridElement In Me.legendGrid2.GetSelectedElements
+        For Each element As GridElement In Me.legendGrid2.GetSelectedElements
             ' Row selection granularity is set in InitSuperGrid, so every selected element is
             ' expected to be a GridRow.
-            Dim _LegendEntry = TryCast(DirectCast(obj, GridRow).DataItem, Legend.LegendEntry)
+            Dim _LegendEntry = TryCast(DirectCast(element, GridRow).DataItem, Legend.LegendEntry)
             If _LegendEntry IsNot Nothing Then
                 toBeRemoved.Add(_LegendEntry)
             End If
