@@ -3,7 +3,7 @@ Imports DevComponents.DotNetBar
 
 Namespace Aegis.MainWindow
 
-    ''' <summary>The main window's ribbon commands, as jobs.md lists them, each reaching a handler.</summary>
+    ''' <summary>The main window's ribbon commands, each reaching a handler.</summary>
     Public Class MainWindowWiringTests
 
         ''' <summary>Every item the ribbon shows: its own items (application menu, quick access) and those of its tabs' bars.</summary>
