@@ -60,8 +60,8 @@ Public Class BasicCellContextMenu
             Next
             ' Cells inside selected rows are checked too, since they may not appear in
             ' SelectedCells.
-            For Each item2 As Object In grid_panel.SelectedRows
-                Dim row As GridRow = TryCast(item2, GridRow)
+            For Each rowItem As Object In grid_panel.SelectedRows
+                Dim row As GridRow = TryCast(rowItem, GridRow)
                 If Not row Is Nothing Then
                     For Each c As GridCell In row.SelectedCells
                         If Not c Is Nothing Then

@@ -167,18 +167,18 @@ Public Class CustomColorPickerButton
         ' with A = 128, picking red gives FromArgb(128, red); with A = 0, red is taken as picked.
         AddHandler rgb.SelectedColorChanged, New RBGColorItems.SelectedColorChangedEventHandler(
             Sub() Me.SelectedColor = If(Me.SelectedColor.A = 0,
-                          rgb.SelectedColor, Color.FromArgb(CInt(Me.SelectedColor.A), rgb.SelectedColor)))
+                          rgb.SelectedColor, Color.FromArgb(Me.SelectedColor.A, rgb.SelectedColor)))
 
         MyBase.SubItems.AddRange(rgb.MenuItems.ToArray())
 
         If (Me.AllowNoColor) Then
 
-            Dim item1 As New NoColorItem
+            Dim noColorItem As New NoColorItem
             ' No color is stored as Color.Transparent (A = 0). The indicator then draws only a
             ' frame, and the next pick keeps its own alpha.
-            AddHandler item1.Click, New EventHandler(Sub() Me.SelectedColor = Color.Transparent)
+            AddHandler noColorItem.Click, New EventHandler(Sub() Me.SelectedColor = Color.Transparent)
 
-            MyBase.SubItems.Add(item1)
+            MyBase.SubItems.Add(noColorItem)
 
         End If
 
@@ -186,7 +186,7 @@ Public Class CustomColorPickerButton
 
         AddHandler colors.SelectedColorChanged, New EventHandler(Of MoreColorsItem.ColorChangedEventargs)(
             Sub() Me.SelectedColor = If(Me.SelectedColor.A = 0,
-                          colors.SelectedColor, Color.FromArgb(CInt(Me.SelectedColor.A), colors.SelectedColor)))
+                          colors.SelectedColor, Color.FromArgb(Me.SelectedColor.A, colors.SelectedColor)))
 
         MyBase.SubItems.Add(colors)
 
@@ -216,7 +216,7 @@ Public Class CustomColorPickerButton
         End If
 
         ' For example, width 100 and padding 3 give 100 - 12 - 8 = 80.
-        Dim num As Integer = Size.Width - 12 - (2 * _ColorIndicatorPadding + 2)
+        Dim imageWidth As Integer = Size.Width - 12 - (2 * _ColorIndicatorPadding + 2)
 
         Dim imageHeight As Integer = Size.Height - (2 * _ColorIndicatorPadding)
         If imageHeight <= 0 Then
@@ -224,16 +224,16 @@ Public Class CustomColorPickerButton
         End If
 
         ' When the width is zero or less, the previous image stays.
-        If num > 0 Then
-            Dim img As New Bitmap(num, imageHeight)
+        If imageWidth > 0 Then
+            Dim img As New Bitmap(imageWidth, imageHeight)
             Using g As Graphics = Graphics.FromImage(img), p As New Pen(Color.Black), br As New SolidBrush(Me._SelectedColor)
                 If _SelectedColor.A = 0 Then
-                    g.DrawRectangle(p, 0, 0, (num - 1), (imageHeight - 1))
+                    g.DrawRectangle(p, 0, 0, (imageWidth - 1), (imageHeight - 1))
                 Else
                     ' The fill is inset by one pixel so the black frame drawn next stays visible
                     ' around it.
-                    g.FillRectangle(br, 1, 1, (num - 2), (imageHeight - 2))
-                    g.DrawRectangle(p, 0, 0, (num - 1), (imageHeight - 1))
+                    g.FillRectangle(br, 1, 1, (imageWidth - 2), (imageHeight - 2))
+                    g.DrawRectangle(p, 0, 0, (imageWidth - 1), (imageHeight - 1))
                 End If
             End Using
             Dim oldImage As Image = MyBase.Image

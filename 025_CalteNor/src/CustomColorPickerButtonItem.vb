@@ -62,10 +62,10 @@ Public Class CustomColorPickerButtonItem
         border_g = Graphics.FromImage(bm)
         Dim w As Integer = base_image.Width
         Dim h As Integer = base_image.Height
-        Using b1 As New SolidBrush(Color.White)
+        Using whiteBrush As New SolidBrush(Color.White)
             ' The strip is painted white first, so colours that are not fully opaque show over
             ' white and not over the icon.
-            border_g.FillRectangle(b1, New Rectangle(0, 12, w, 5))
+            border_g.FillRectangle(whiteBrush, New Rectangle(0, 12, w, 5))
 
         End Using
 

@@ -166,8 +166,7 @@ Public Class DetonatorComboBox
                 Return
             End If
             _isValueChanged = value
-            ' This literal must match PI_IS_VALUE_CHANGED.
-            OnPropertyChanged("isValueChanged")
+            OnPropertyChanged(PI_IS_VALUE_CHANGED)
         End Set
     End Property
 

@@ -99,7 +99,7 @@ Public Class DockMainManager
         Else
             ' The dictionary key is the prefixed name. A repeated name returns the existing item,
             ' and the new control is ignored.
-            itemName = "Container_" + name
+            itemName = cstrContainerItemPrefix + name
             If _dockItems.ContainsKey(itemName) Then
                 containerItem = Me._dockItems.Item(itemName)
             Else
@@ -305,8 +305,8 @@ Public Class DockMainManager
         Dim i As Integer = 0
         ' The count is taken before the loop, and index 0 is always removed because each RemoveBar
         ' shortens the collection.
-        Dim num2 As Integer = (MyBase.Bars.Count - 1)
-        Do While (i <= num2)
+        Dim lastIndex As Integer = (MyBase.Bars.Count - 1)
+        Do While (i <= lastIndex)
             item = MyBase.Bars(0)
             MyBase.RemoveBar(item)
             item.Dispose()
@@ -316,7 +316,7 @@ Public Class DockMainManager
     Public WriteOnly Property EnabledDockingAllBars() As Boolean
         Set(ByVal value As Boolean)
             Dim bar As Bar
-            Dim flag As Boolean = False
+            Dim projectItemFound As Boolean = False
             If (MyBase.Bars IsNot Nothing) Then
                 For Each bar In MyBase.Bars
                     If (bar IsNot Nothing) Then
@@ -328,17 +328,17 @@ Public Class DockMainManager
                         bar.CanDockBottom = value
                         bar.CanDockTab = value
                         ' When enabling, only the first bar that holds the project item is
-                        ' restricted again. Once flag is set, later bars keep the full settings.
-                        If (value AndAlso (Not flag)) Then
+                        ' restricted again. Once projectItemFound is set, later bars keep the full settings.
+                        If (value AndAlso (Not projectItemFound)) Then
                             Dim item As Object
                             For Each item In bar.Items
                                 ' item is typed Object, so Name is resolved late at run time.
                                 If Object.Equals(item.Name, _projectItemName) Then
-                                    flag = True
+                                    projectItemFound = True
                                     Exit For
                                 End If
                             Next
-                            DisabledDockingInItemBar(bar, flag)
+                            DisabledDockingInItemBar(bar, projectItemFound)
                         End If
                     End If
                 Next

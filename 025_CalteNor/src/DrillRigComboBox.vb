@@ -137,13 +137,13 @@ Public Class DrillRigComboBox
 				' first.
 				If drills IsNot Nothing AndAlso drills.Count() > 0 Then
 					Dim objects = drills.OrderBy(Function(x) x.ID)
-					For Each obj As DrillRig In objects
+					For Each rig As DrillRig In objects
 						' Rigs equal to a default-constructed DrillRig are left out.
-						If Equals(New DrillRig(), obj) Then
+						If Equals(New DrillRig(), rig) Then
 							Continue For
 						End If
-						_bindingList.Add(New DrillRigListItemObject(obj) With {.DisplayBaseUnits = displayBaseUnits})
-					Next obj
+						_bindingList.Add(New DrillRigListItemObject(rig) With {.DisplayBaseUnits = displayBaseUnits})
+					Next rig
 				End If
 				DataSource = _bindingList
 	End Sub

@@ -238,16 +238,16 @@ Public Class EditControlAngle
     End Property
 
     Public Overridable Sub InitializeContext(ByVal cell As GridCell, ByVal style As CellVisualStyle) Implements IGridCellEditControl.InitializeContext
-        Me._editorCell = CType(cell, GridCell)
+        Me._editorCell = cell
         ' The baseline is taken after formatting, so the initial formatted text does not count
         ' as an edit.
         SetText(Me.GetValue(Me._editorCell.Value))
         Me._editorValueBeforeEdit = Me.Text
         ' The style is cast to VisualStyle to read Font and TextColor.
-        If (CObj(style) IsNot Nothing) Then
+        If (style IsNot Nothing) Then
             Me.Font = CType(style, VisualStyle).Font
         End If
-        If (CObj(style) IsNot Nothing) Then
+        If (style IsNot Nothing) Then
             MyBase.ForeColor = CType(style, VisualStyle).TextColor
         End If
         ' The field is set directly so that SetEditorDirty is not triggered.

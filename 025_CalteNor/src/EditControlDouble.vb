@@ -48,9 +48,9 @@ Public Class EditControlDouble
 		' The read-only flag is applied before MyBase.InitializeContext, so it is already in place
 		' when the base initialises. Rows whose item lacks IContainReadonlyProperties leave
 		' cell.ReadOnly as it was, without resetting it.
-		Dim obj = TryCast(cell.GridRow.DataItem, IContainReadonlyProperties)
-		If obj IsNot Nothing Then
-			cell.ReadOnly = obj.ReadOnlyProperties.Contains(cell.GridColumn.DataPropertyName)
+		Dim readOnlyItem = TryCast(cell.GridRow.DataItem, IContainReadonlyProperties)
+		If readOnlyItem IsNot Nothing Then
+			cell.ReadOnly = readOnlyItem.ReadOnlyProperties.Contains(cell.GridColumn.DataPropertyName)
 		End If
 
 		MyBase.InitializeContext(cell, style)

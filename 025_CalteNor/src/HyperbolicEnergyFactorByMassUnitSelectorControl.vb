@@ -36,7 +36,7 @@ Public Class HyperbolicEnergyFactorByMassUnitSelectorControl
             max_width = Math.Max(max_width, imperial_label_size.Width)
             ' Both buttons and headings share one width so they line up. For example, label widths
             ' 84 and 97 give 107.
-            max_width += &HA
+            max_width += 10
             btn_mjptonne.Text = String.Format(My.Resources.str_span_width_span_span_width_Energy2, max_width, metric_label)
             btn_kcalpton.Text = String.Format(My.Resources.str_span_width_span_span_width_Energy3, max_width, imper_label)
             lbl_metric.Text = String.Format(My.Resources.str_span_width_Metric_span_span_width7, max_width)

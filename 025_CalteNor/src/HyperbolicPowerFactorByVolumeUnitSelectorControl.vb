@@ -36,7 +36,7 @@ Public Class HyperbolicPowerFactorByVolumeUnitSelectorControl
             max_width = Math.Max(imperial_label_size.Width, max_width)
             ' Both buttons and headings share one width so they line up. For example, label widths
             ' 84 and 97 give 107.
-            max_width += &HA
+            max_width += 10
             btn_kgcm.Text = String.Format(My.Resources.str_span_width_span_span_width_Powder2, max_width, metric_label)
             btn_lbsft3.Text = String.Format(My.Resources.str_span_width_span_span_width_Powder3, max_width, imper_label)
             lbl_metric.Text = String.Format(My.Resources.str_span_width_Metric_span_span_width2, max_width)

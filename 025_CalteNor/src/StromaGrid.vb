@@ -477,7 +477,7 @@ Public Class StromaGrid
             Dim clipboard_column_count As Integer = selected_cell.ColumnIndex + clipboard_row_array.Select(Function(x) x.Count).DefaultIfEmpty(0).Max()
             Dim existing_row_count As Integer = grid.Rows.Count
             Dim existing_column_count As Integer = grid.Columns.Count
-            Dim last_grid_row_index As Integer = CInt(grid.Rows.Count - 1)
+            Dim last_grid_row_index As Integer = grid.Rows.Count - 1
             Dim last_grid_column_index As Integer = grid.Columns.Count - 1
 
             If insert_row_count > existing_row_count Then
@@ -522,7 +522,7 @@ Public Class StromaGrid
 
             current_row_pasted = True
             current_grid_column = selected_cell.ColumnIndex
-            Dim current_column_count As Integer = CInt(current_grid_row_base.Cells.Count - 1)
+            Dim current_column_count As Integer = current_grid_row_base.Cells.Count - 1
             ' Set values starting from the top most row
             While current_grid_column <= current_column_count
                 ' A row ends when this clipboard line runs out of values or the grid row runs out
@@ -741,7 +741,7 @@ continue_handler:
 
         Dim new_grid_row As GridRow
         new_grid_row = New GridRow()
-        Dim current_count As Integer = CInt(PrimaryGrid.Columns.Count)
+        Dim current_count As Integer = PrimaryGrid.Columns.Count
         For k = 1 To current_count
             new_grid_row.Cells.Add(New GridCell(Nothing))
         Next
@@ -860,7 +860,7 @@ continue_handler:
             PrimaryGrid.Columns.RemoveAt(grid_element.ColumnIndex)
         Next
         ' The selection moves to the column left of the first removed column, or to column 0.
-        index = CInt(selected_grid_column_collection.Min(Function(s) s.ColumnIndex) - 1)
+        index = selected_grid_column_collection.Min(Function(s) s.ColumnIndex) - 1
         PrimaryGrid.ClearAll()
         PrimaryGrid.SetSelectedColumns(If(index < 0, 0, index), 1, True)
     End Sub

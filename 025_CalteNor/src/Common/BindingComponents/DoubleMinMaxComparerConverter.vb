@@ -21,8 +21,7 @@ Public Class DoubleMinMaxComparerConverter
     Public Overrides Function GetProperties(ByVal context As ITypeDescriptorContext, ByVal value As Object, ByVal attributes() As System.Attribute) As PropertyDescriptorCollection
         ' Properties are read from DoubleMinMaxComparer itself, so a property grid shows the
         ' minimum and maximum as editable children.
-        Dim properties As PropertyDescriptorCollection = TypeDescriptor.GetProperties(GetType(DoubleMinMaxComparer), attributes).Sort(_propertyOrder)
-        Return properties
+        Return TypeDescriptor.GetProperties(GetType(DoubleMinMaxComparer), attributes).Sort(_propertyOrder)
     End Function
 
     Public Overrides Function CanConvertFrom(ByVal context As ITypeDescriptorContext, ByVal sourceType As System.Type) As Boolean

@@ -34,9 +34,9 @@ Partial Public Class UnitNumericDisplayTextbox
   ''' Measures only once: the first instance to change size sets the factor, and every instance
   ''' shares it. At 120 DPI it is 120 / 96 = 1.25.
   ''' </summary>
-  Private Shared Sub UpdateDpi(ByVal obj As UnitNumericDisplayTextbox)
+  Private Shared Sub UpdateDpi(ByVal instance As UnitNumericDisplayTextbox)
     If (DPI_MULTIPLIER <= 0) Then
-      Dim g = obj.CreateGraphics()
+      Dim g = instance.CreateGraphics()
       DPI_MULTIPLIER = g.DpiX / 96.0F
 
       g.Dispose()

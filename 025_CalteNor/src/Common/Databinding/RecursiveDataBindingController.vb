@@ -86,10 +86,10 @@ Partial Public Class RecursiveDataBindingController
             End If
 
             'update reference
-            Dim value2 As INotifyPropertyChanged = getMemberValue(key)
+            Dim memberValue As INotifyPropertyChanged = getMemberValue(key)
 
             'set new value. this must be done after add/removehandler since event is not fired and reference is not updated unless add/removehandler is done first
-            childController.updateBoundObject(value2)
+            childController.updateBoundObject(memberValue)
         Next
     End Sub
 
