@@ -2,7 +2,7 @@ Imports UUBase.Common.ObjectStyles
 
 Namespace Common.[String]
 
-    ''' <summary>The style a label's text is drawn in (the rest of TextLabel is in Common/String).</summary>
+    ''' <summary>The style a label's text is drawn in.</summary>
     Partial Public Class TextLabel
 
         Public Sub New(text As String, textStyle As TextStyle)
