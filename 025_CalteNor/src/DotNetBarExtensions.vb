@@ -173,12 +173,12 @@ Public Module DotNetBarExtensions
                                 result_item = converted.ToString()
                             End If
                         ElseIf val_cw IsNot Nothing Then
-                            Dim init_value2 = CDbl(cell.Value)
+                            Dim init_value = CDbl(cell.Value)
                             If val_cw.DisplayUnit = val_cw.UnitConverter.BaseIndex Then
-                                result_item = init_value2.ToString()
+                                result_item = init_value.ToString()
                             Else
-                                Dim converted2 = val_cw.UnitConverter.ConvertFromBase(init_value2)
-                                result_item = converted2.ToString()
+                                Dim converted = val_cw.UnitConverter.ConvertFromBase(init_value)
+                                result_item = converted.ToString()
                             End If
                         Else
                             If TypeOf cell.Value Is UUBase.Common.Math.Units.Cost.unit Then
