@@ -216,7 +216,7 @@ Namespace UU_IO
         ''' appear exactly once. A Nothing list returns at once without reading anything.
         ''' </summary>
         Private Sub ParseUnitParameters(ByRef reader As XmlTextReader, ByRef SurveyedCurves As SortedList(Of Integer, Point3))
-            Dim num As Integer
+            Dim rayIndex As Integer
             Dim x As Double?
             Dim y As Double?
             Dim z As Double?
@@ -230,7 +230,7 @@ Namespace UU_IO
                 Throw New RingReaderException(String.Format("Invalid xml structure {0}", GetTextReaderPosErrorMesage(reader)))
             End If
 
-            num = -1
+            rayIndex = -1
             x = Nothing
             y = Nothing
             z = Nothing
@@ -241,13 +241,13 @@ Namespace UU_IO
                     Select Case reader.Name
                         Case "RayNum"
                             Try
-                                If num = -1 Then
+                                If rayIndex = -1 Then
                                     ' RayNum is 1-based in the file and stored 0-based. For
                                     ' example, RayNum 1 becomes key 0, and RayNum 0 or a negative
                                     ' value is rejected.
-                                    num = reader.ReadElementContentAsInt - 1
+                                    rayIndex = reader.ReadElementContentAsInt - 1
                                     positioned = True
-                                    If num < 0 Then
+                                    If rayIndex < 0 Then
                                         Throw New RingReaderException(String.Format("Invalid value for 'Rainum' {0}", GetTextReaderPosErrorMesage(reader)))
                                     End If
                                 Else
@@ -299,7 +299,7 @@ Namespace UU_IO
                 End If
             End While
 
-            If num = -1 Then
+            If rayIndex = -1 Then
                 Throw New RingReaderException(String.Format("Unexpected end of XML. {0}", GetTextReaderPosErrorMesage(reader)))
             End If
 
@@ -317,8 +317,8 @@ Namespace UU_IO
 
             ' Two CurveParameters with the same RayNum in one hole are rejected rather than
             ' overwritten.
-            If SurveyedCurves.Keys.Contains(num) Then
-                Throw New RingReaderException(String.Format("Duplicated: Surveyed curve with index [{0}]. The file cannot be read {1}", num, GetTextReaderPosErrorMesage(reader)))
+            If SurveyedCurves.Keys.Contains(rayIndex) Then
+                Throw New RingReaderException(String.Format("Duplicated: Surveyed curve with index [{0}]. The file cannot be read {1}", rayIndex, GetTextReaderPosErrorMesage(reader)))
             Else
                 pt = New Point3(x.Value, y.Value, z.Value)
                 ' For Imperial files each coordinate goes through converter.ConvertToBase before
@@ -328,7 +328,7 @@ Namespace UU_IO
                 End If
                 ' SortedList keeps points ordered by ray number, not by file order. Rays read as
                 ' 3, 1, 2 give the polyline order 1, 2, 3.
-                SurveyedCurves.Add(num, pt)
+                SurveyedCurves.Add(rayIndex, pt)
             End If
         End Sub
 

@@ -60,10 +60,10 @@ Namespace UU_IO.Surpac
                                                     reference_point As Point3,
                                                     reference_plane As CoordinatePlane3) As SurpacStringRecord
 
-            Dim num As Integer
+            Dim str_number As Integer
             Dim dvalue_data As List(Of String)
 
-            num = options.StringNumber
+            str_number = options.StringNumber
 
             ' A new builder is created for each call, so the running distance starts again and
             ' distance and bearing entries are never set here.
@@ -73,19 +73,19 @@ Namespace UU_IO.Surpac
             ' across the whole document.
             _pointNumber += 1
 
-            Return CreateNewSurpacString(num, point, dvalue_data)
+            Return CreateNewSurpacString(str_number, point, dvalue_data)
         End Function
 
         Public Sub AddPoint(point As Point3, options As SurpacStringRecordOption)
-            Dim num As Integer
+            Dim str_number As Integer
             Dim rec As SurpacStringRecord
 
-            num = options.StringNumber
+            str_number = options.StringNumber
 
             Dim dvalue_data As List(Of String) = New SurpacStringDocument.DValueBuilder(ScaleFactor()).BuildDValues(options.DValues, point, 1, Nothing, String.Empty, String.Empty, String.Empty, String.Empty, _pointNumber, Nothing, Nothing, -1, String.Empty)
 
             _pointNumber += 1
-            rec = CreateNewSurpacString(num, point, dvalue_data)
+            rec = CreateNewSurpacString(str_number, point, dvalue_data)
 
             ' A Nothing point gives a Nothing record, and then neither the record nor its closing
             ' null record is added.

@@ -274,7 +274,6 @@ Namespace UU_IO.Datamine.Readers
 
                 Dim vP0 As New Point3(P1.X, P1.Y, P1.Z)
                 Dim vNormal As Vector3 = vTriA.crossProduct(vTriB)
-                Dim schlow = vNormal.magnitude()
 
                 Dim pl1 As New Plane3(vP0, vNormal)
 
@@ -360,29 +359,29 @@ Namespace UU_IO.Datamine.Readers
             Dim mapPointIdToMeshPointId As New Dictionary(Of Integer, Integer)
             Dim meshPoints As New List(Of Point3)
             Dim meshtriangles As New List(Of TrianglePointIndexSet)
-            Dim progressValue As Integer = -1
+            Dim colorIndex As Integer = -1
 
             Dim token As New TokenCounter()
 
             For Each Tria As WireframeTriangle In triangles
                 ' After the loop this holds the Color of the last triangle only, which picks the
                 ' palette colour. It stays -1 for an empty list.
-                progressValue = Tria.Color
+                colorIndex = Tria.Color
 
-                Dim num As Integer = 0
-                Dim iiii(2) As Integer
+                Dim cornerIndex As Integer = 0
+                Dim meshPointIds(2) As Integer
                 If pp_uconverter Is Nothing Then
                     For Each pntid As Integer In {Tria.PID1, Tria.PID2, Tria.PID3}
                         If Not mapPointIdToMeshPointId.ContainsKey(pntid) Then
                             Dim p As WireframePoint = Me.pp_points(pntid)
                             meshPoints.Add(New Point3(p.X, p.Y, p.Z))
                             mapPointIdToMeshPointId(pntid) = nextpointId
-                            iiii(num) = nextpointId
+                            meshPointIds(cornerIndex) = nextpointId
                             nextpointId += 1
                         Else
-                            iiii(num) = mapPointIdToMeshPointId(pntid)
+                            meshPointIds(cornerIndex) = mapPointIdToMeshPointId(pntid)
                         End If
-                        num += 1
+                        cornerIndex += 1
                     Next
                 Else
                     For Each pntid As Integer In {Tria.PID1, Tria.PID2, Tria.PID3}
@@ -392,16 +391,16 @@ Namespace UU_IO.Datamine.Readers
                             ' unit; without a converter the file values are used as they are.
                             meshPoints.Add(New Point3(pp_uconverter.ConvertToBase(p.X), pp_uconverter.ConvertToBase(p.Y), pp_uconverter.ConvertToBase(p.Z)))
                             mapPointIdToMeshPointId(pntid) = nextpointId
-                            iiii(num) = nextpointId
+                            meshPointIds(cornerIndex) = nextpointId
                             nextpointId += 1
                         Else
-                            iiii(num) = mapPointIdToMeshPointId(pntid)
+                            meshPointIds(cornerIndex) = mapPointIdToMeshPointId(pntid)
                         End If
-                        num += 1
+                        cornerIndex += 1
                     Next
                 End If
 
-                meshtriangles.Add(New TrianglePointIndexSet(iiii(0), iiii(1), iiii(2)))
+                meshtriangles.Add(New TrianglePointIndexSet(meshPointIds(0), meshPointIds(1), meshPointIds(2)))
 
                 ' Only values from 0 to 255 become tag tokens; others are ignored.
                 If Tria.M4DNUM >= 0 AndAlso Tria.M4DNUM <= 255 Then
@@ -413,11 +412,11 @@ Namespace UU_IO.Datamine.Readers
             Next
 
             Dim colorPaletteMap As New DatamineColorPaletteMap()
-            Dim col As System.Drawing.Color = colorPaletteMap.GetColor(progressValue)
+            Dim col As System.Drawing.Color = colorPaletteMap.GetColor(colorIndex)
             Dim m As New Mesh(meshPoints, meshtriangles)
             ' The imported colour is set and logged only when the palette returns a colour.
             If col <> System.Drawing.Color.Empty Then
-                Me.pp_loadlog.AppendLine(String.Format(LanguageTranslationString.DataMineMeshReader_58, progressValue.ToString()))
+                Me.pp_loadlog.AppendLine(String.Format(LanguageTranslationString.DataMineMeshReader_58, colorIndex.ToString()))
                 m.ImportedColor = col
             End If
 

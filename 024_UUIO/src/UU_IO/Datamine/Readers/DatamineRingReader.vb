@@ -76,13 +76,13 @@ Namespace UU_IO.Datamine.Readers
                 Dim ringNumber = CInt(_dataRecord(num_ring_number))
                 Dim holeNumber = CInt(_dataRecord(num_hole_number))
 
-                Dim _tmp_p As Point3
-                _tmp_p = ToPoint3(_dataRecord(num_x1), _dataRecord(num_y1), _dataRecord(num_z1))
-                Dim _tmp_la1 = New DatamineHole.HolePoint(_tmp_p.x, _tmp_p.y, _tmp_p.z, ringNumber)
+                Dim readPoint As Point3
+                readPoint = ToPoint3(_dataRecord(num_x1), _dataRecord(num_y1), _dataRecord(num_z1))
+                Dim pointOnHole = New DatamineHole.HolePoint(readPoint.x, readPoint.y, readPoint.z, ringNumber)
                 ' x2/y2/z2 becomes the hole pivot, while x1/y1/z1 becomes a point on the hole.
-                _tmp_p = ToPoint3(_dataRecord(num_x2), _dataRecord(num_y2), _dataRecord(num_z2))
+                readPoint = ToPoint3(_dataRecord(num_x2), _dataRecord(num_y2), _dataRecord(num_z2))
 
-                Dim _pivot = New DatamineHole.HolePoint(_tmp_p.x, _tmp_p.y, _tmp_p.z, ringNumber)
+                Dim _pivot = New DatamineHole.HolePoint(readPoint.x, readPoint.y, readPoint.z, ringNumber)
 
                 Dim _sectorNumber = CInt(_dataRecord(num_sector_number))
                 ' Only the first record of a sector sets the ring's name, azimuth, dip and origin.
@@ -94,8 +94,8 @@ Namespace UU_IO.Datamine.Readers
                     _dmRing.Azimuth = _dataRecord(num_azimuth)
                     _dmRing.Dip = _dataRecord(num_dip)
 
-                    _tmp_p = ToPoint3(_dataRecord(num_x_pivot), _dataRecord(num_y_pivot), _dataRecord(num_z_pivot))
-                    _dmRing.Origin = _tmp_p
+                    readPoint = ToPoint3(_dataRecord(num_x_pivot), _dataRecord(num_y_pivot), _dataRecord(num_z_pivot))
+                    _dmRing.Origin = readPoint
                     ringslist.Add(_sectorNumber, _dmRing)
                 End If
 
@@ -106,11 +106,11 @@ Namespace UU_IO.Datamine.Readers
                     ' Converting through Double turns 12.0 into the name "12" and 12.5 into
                     ' "12.5".
                     _dhole.Name = CDbl(_dataRecord(num_original_hole_number)).ToString()
-                    _dhole.Points.Add(_tmp_la1)
+                    _dhole.Points.Add(pointOnHole)
                     _dhole.Pivot = _pivot
                     ringslist(_sectorNumber).Holes.Add(holeNumber, _dhole)
                 Else
-                    ringslist(_sectorNumber).Holes(holeNumber).Points.Add(_tmp_la1)
+                    ringslist(_sectorNumber).Holes(holeNumber).Points.Add(pointOnHole)
                 End If
 
             Next

@@ -118,8 +118,8 @@ Namespace UU_IO.Datamine.Readers
         Dim newX As Double = Convert.ToDouble(current(_columnIds.X))
         Dim newY As Double = Convert.ToDouble(current(_columnIds.Y))
         Dim newZ As Double = Convert.ToDouble(current(_columnIds.Z))
-        Dim num As Integer = ReaderMethods.CorrectOutOfRangeInteger(Convert.ToDouble(current(_columnIds.Id)))
-        Dim wireframePoint As WireframePoint = New WireframePoint(num, newX, newY, newZ)
+        Dim pointId As Integer = ReaderMethods.CorrectOutOfRangeInteger(Convert.ToDouble(current(_columnIds.Id)))
+        Dim wireframePoint As WireframePoint = New WireframePoint(pointId, newX, newY, newZ)
 
         ' The first record with a given id is kept and later duplicates are dropped.
         If Not Points.ContainsKey(wireframePoint.ID) Then

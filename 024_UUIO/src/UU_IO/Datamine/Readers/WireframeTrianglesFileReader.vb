@@ -142,15 +142,15 @@ Namespace UU_IO.Datamine.Readers
             If Me.DataRecords Is Nothing OrElse Me.DataRecords.Count = 0 Then Exit Sub
             Me.Triangles = New Dictionary(Of Integer, WireframeTriangle)
             For Each data_record As List(Of Object) In Me.DataRecords
-                Dim x1 As Integer =
+                Dim pointId1 As Integer =
                     ReaderMethods.CorrectOutOfRangeInteger(Convert.ToDouble(data_record(Me._fieldIndices.FIRSTINDEX)))
-                Dim x2 As Integer =
+                Dim pointId2 As Integer =
                     ReaderMethods.CorrectOutOfRangeInteger(Convert.ToDouble(data_record(Me._fieldIndices.SECONDINDEX)))
-                Dim x3 As Integer =
+                Dim pointId3 As Integer =
                     ReaderMethods.CorrectOutOfRangeInteger(Convert.ToDouble(data_record(Me._fieldIndices.THIRDINDEX)))
-                Dim x4 As Integer =
+                Dim triangleId As Integer =
                     ReaderMethods.CorrectOutOfRangeInteger(Convert.ToDouble(data_record(Me._fieldIndices.FOURTHINDEX)))
-                Dim triangle As New WireframeTriangle(x1, x2, x3, x4)
+                Dim triangle As New WireframeTriangle(pointId1, pointId2, pointId3, triangleId)
                 Dim value As Integer?
                 value = Me.GetFieldValue(Me._fieldIndices.COLORINDEX, data_record)
                 If value.HasValue Then
