@@ -624,7 +624,7 @@ Public Class CADViewportWithOverlay
                     gl.Disable(gl.COLOR_LOGIC_OP)
 
                     ' The label is stored in the control's Text property before it is drawn.
-                    Text = inches(myLength, 2, True)
+                    Text = FormatLength(myLength, 2, True)
                     DrawTextOutlined(CInt(labelPlacement.X), CInt(labelPlacement.Y), Text, Font, ViewportTextInsideColor, ViewportTextOutlineColor, ViewportTextOutlineThickness, alignment)
 
                     gl.Enable(gl.COLOR_LOGIC_OP)
@@ -644,8 +644,8 @@ Public Class CADViewportWithOverlay
             ' Window Y grows downward and GL Y grows upward. For example, Height 600 and mouse Y
             ' 100 give 500.
             Dim lowerLeft As New Point2D(mouseCursorLocation.X, Height - mouseCursorLocation.Y)
-            Dim legitLive As Point3D = Nothing
-            Me.ScreenToPlane(mouseCursorLocation, workingPlane, legitLive)
+            Dim cursorOnPlane As Point3D = Nothing
+            Me.ScreenToPlane(mouseCursorLocation, workingPlane, cursorOnPlane)
 
             If dragging AndAlso ActionMode = devDept.Eyeshot.actionType.None Then
                 gl.Begin(gl.LINES)
@@ -656,26 +656,26 @@ Public Class CADViewportWithOverlay
                 gl.End()
 
                 Dim labelText As String = String.Empty
-                If legitLive IsNot Nothing Then labelText = String.Format("X: {0}{3} Y: {1}{3} Z: {2}", inches(legitLive.X, 2, False), inches(legitLive.Y, 2, False), inches(legitLive.Z, 2, False), System.Environment.NewLine)
+                If cursorOnPlane IsNot Nothing Then labelText = String.Format("X: {0}{3} Y: {1}{3} Z: {2}", FormatLength(cursorOnPlane.X, 2, False), FormatLength(cursorOnPlane.Y, 2, False), FormatLength(cursorOnPlane.Z, 2, False), System.Environment.NewLine)
 
-                If clientSelectedPoints.Count > 0 AndAlso legitLive IsNot Nothing Then
+                If clientSelectedPoints.Count > 0 AndAlso cursorOnPlane IsNot Nothing Then
                     Dim start As Point3D = clientSelectedPoints(clientSelectedPoints.Count - 1)
-                    Dim temp As Point3D = WorldToScreen(start)
-                    Dim sizeOfArrow As Point3D = legitLive - start
+                    Dim startOnScreen As Point3D = WorldToScreen(start)
+                    Dim sizeOfArrow As Point3D = cursorOnPlane - start
                     gl.LineStipple(1, &HF0F)
                     gl.Enable(gl.LINE_STIPPLE)
                     gl.Begin(gl.LINES)
-                    gl.Vertex2d(temp.X, temp.Y)
+                    gl.Vertex2d(startOnScreen.X, startOnScreen.Y)
                     lowerLeft.DrawGL()
 
                     If DrawArrowHead Then
-                        Dim v As Vector2D = Vector2D.Subtract(lowerLeft, temp)
-                        Dim temp2 As Vector2D
+                        Dim v As Vector2D = Vector2D.Subtract(lowerLeft, startOnScreen)
+                        Dim arrowSide As Vector2D
                         v.Normalize()
 
-                        temp2 = New Vector2D(-v.Y, v.X)
-                        Dim arrowPoint1 As Point2D = lowerLeft - 25 * v - 15 * temp2
-                        Dim arrowPoint2 As Point2D = lowerLeft - 25 * v + 15 * temp2
+                        arrowSide = New Vector2D(-v.Y, v.X)
+                        Dim arrowPoint1 As Point2D = lowerLeft - 25 * v - 15 * arrowSide
+                        Dim arrowPoint2 As Point2D = lowerLeft - 25 * v + 15 * arrowSide
 
                         arrowPoint1.DrawGL()
                         lowerLeft.DrawGL()
@@ -710,11 +710,11 @@ Public Class CADViewportWithOverlay
 
                     ' The total is the live segment plus every segment between the points already
                     ' picked.
-                    Dim totalLength As Double = Point3D.Distance(start, legitLive)
+                    Dim totalLength As Double = Point3D.Distance(start, cursorOnPlane)
                     For i As Integer = clientSelectedPoints.Count - 2 To 0 Step -1
                         totalLength += Point3D.Distance(clientSelectedPoints(i + 1), clientSelectedPoints(i))
                     Next
-                    labelText = labelText & System.Environment.NewLine & inches(totalLength, 2, True)
+                    labelText = labelText & System.Environment.NewLine & FormatLength(totalLength, 2, True)
                 End If
 
                 ' When a CursorAnnotation is set, it replaces the whole label, including the
@@ -749,29 +749,29 @@ Public Class CADViewportWithOverlay
 
             gl.LineWidth(1)
 
-            Dim legitSoft As Point3D = Nothing
-            Me.ScreenToPlane(mouseCursorLocation, workingPlane, legitSoft)
+            Dim cursorOnPlane As Point3D = Nothing
+            Me.ScreenToPlane(mouseCursorLocation, workingPlane, cursorOnPlane)
 
-            If clientSelectedPoints.Count = 0 AndAlso legitSoft IsNot Nothing Then
+            If clientSelectedPoints.Count = 0 AndAlso cursorOnPlane IsNot Nothing Then
                 If dragging AndAlso ActionMode = devDept.Eyeshot.actionType.None Then
                     gl.Begin(gl.LINES)
-                    WorldToScreen(legitSoft + 100000 * workingPlane.AxisY).DrawGL()
-                    WorldToScreen(legitSoft - 100000 * workingPlane.AxisY).DrawGL()
+                    WorldToScreen(cursorOnPlane + 100000 * workingPlane.AxisY).DrawGL()
+                    WorldToScreen(cursorOnPlane - 100000 * workingPlane.AxisY).DrawGL()
 
-                    WorldToScreen(legitSoft + 100000 * workingPlane.AxisX).DrawGL()
-                    WorldToScreen(legitSoft - 100000 * workingPlane.AxisX).DrawGL()
+                    WorldToScreen(cursorOnPlane + 100000 * workingPlane.AxisX).DrawGL()
+                    WorldToScreen(cursorOnPlane - 100000 * workingPlane.AxisX).DrawGL()
                     gl.End()
                 End If
-            ElseIf clientSelectedPoints.Count > 0 AndAlso legitSoft IsNot Nothing Then
+            ElseIf clientSelectedPoints.Count > 0 AndAlso cursorOnPlane IsNot Nothing Then
                 Dim corner As Point3D = clientSelectedPoints(0)
                 If dragging AndAlso ActionMode = devDept.Eyeshot.actionType.None Then
-                    Dim diagonal As Vector3D = Vector3D.Subtract(legitSoft, corner)
+                    Dim diagonal As Vector3D = Vector3D.Subtract(cursorOnPlane, corner)
                     gl.Begin(gl.LINE_STRIP)
                     WorldToScreen(corner).DrawGL()
                     ' The diagonal is projected onto the plane axes to give the other two corners.
                     ' This assumes AxisX and AxisY are unit length and perpendicular.
                     WorldToScreen(corner + Vector3D.Dot(diagonal, workingPlane.AxisX) * workingPlane.AxisX).DrawGL()
-                    WorldToScreen(legitSoft).DrawGL()
+                    WorldToScreen(cursorOnPlane).DrawGL()
                     WorldToScreen(corner + Vector3D.Dot(diagonal, workingPlane.AxisY) * workingPlane.AxisY).DrawGL()
                     WorldToScreen(corner).DrawGL()
                     gl.End()
@@ -803,7 +803,7 @@ Public Class CADViewportWithOverlay
         End If
 
     End Sub
-    Private Function inches(ByVal number As Double, ByVal decimals As Integer, ByVal showUnits As Boolean) As String
+    Private Function FormatLength(ByVal number As Double, ByVal decimals As Integer, ByVal showUnits As Boolean) As String
         If UnitConverter Is Nothing Or BaseUnits = True Then
             ' Math.Round defaults to banker's rounding, so 2.5 rounded to 0 decimals gives 2.
             Dim value As Double = Math.Round(number, decimals)
@@ -824,49 +824,49 @@ Public Class CADViewportWithOverlay
     ''' Draws a 12-pixel square centred on the screen point.
     ''' </summary>
     Private Sub DrawMeasuringCursorV2(ByVal cursor As Point3D)
-        Dim x As Double = cursor.X + 6
-        Dim y As Double = cursor.Y + 6
-        Dim z As Double = cursor.X - 6
-        Dim lower As Double = cursor.Y - 6
-        Dim cornerPoint As Point3D = New Point3D(z, y)
-        Dim firstPoint As Point3D = New Point3D(x, y)
-        Dim middlePoint As Point3D = New Point3D(x, lower)
-        Dim fourthPoint As Point3D = New Point3D(z, lower)
+        Dim right As Double = cursor.X + 6
+        Dim top As Double = cursor.Y + 6
+        Dim left As Double = cursor.X - 6
+        Dim bottom As Double = cursor.Y - 6
+        Dim cornerPoint As Point3D = New Point3D(left, top)
+        Dim firstPoint As Point3D = New Point3D(right, top)
+        Dim middlePoint As Point3D = New Point3D(right, bottom)
+        Dim fourthPoint As Point3D = New Point3D(left, bottom)
         RenderContext.DrawLineLoop(New Point3D() {fourthPoint, middlePoint, firstPoint, cornerPoint})
     End Sub
     ''' <summary>
     ''' Draws a plus sign with arms 6 pixels long. DrawLines takes the points in pairs.
     ''' </summary>
     Private Sub DrawCrossV2(ByVal screenPosition As Point3D)
-        Dim x As Double = screenPosition.X + 6
-        Dim y As Double = screenPosition.Y + 6
-        Dim z As Double = screenPosition.X - 6
-        Dim a As Double = screenPosition.Y - 6
-        Dim f As Double = screenPosition.X
-        Dim g As Double = screenPosition.Y
+        Dim right As Double = screenPosition.X + 6
+        Dim top As Double = screenPosition.Y + 6
+        Dim left As Double = screenPosition.X - 6
+        Dim bottom As Double = screenPosition.Y - 6
+        Dim centerX As Double = screenPosition.X
+        Dim centerY As Double = screenPosition.Y
 
-        Dim topRight As Point3D = New Point3D(f, y)
-        Dim topLeft As Point3D = New Point3D(f, a)
-        Dim bottomLeft As Point3D = New Point3D(x, g)
-        Dim bottomRight As Point3D = New Point3D(z, g)
+        Dim topEnd As Point3D = New Point3D(centerX, top)
+        Dim bottomEnd As Point3D = New Point3D(centerX, bottom)
+        Dim rightEnd As Point3D = New Point3D(right, centerY)
+        Dim leftEnd As Point3D = New Point3D(left, centerY)
 
-        RenderContext.DrawLines(New Point3D() {topLeft, topRight, bottomRight, bottomLeft})
+        RenderContext.DrawLines(New Point3D() {bottomEnd, topEnd, leftEnd, rightEnd})
     End Sub
     ''' <summary>
     ''' Draws an X through the corners of a 12-pixel square centred on the point.
     ''' </summary>
     Public Sub DrawCross(screenPosition As Point3D)
-        Dim x As Double
-        Dim y As Double
-        Dim z As Double
-        x = screenPosition.X + 6
-        y = screenPosition.Y + 6
-        z = screenPosition.X - 6
+        Dim right As Double
+        Dim top As Double
+        Dim left As Double
+        right = screenPosition.X + 6
+        top = screenPosition.Y + 6
+        left = screenPosition.X - 6
 
-        Dim v0 As New Point3D(z, y)
-        Dim v1 As New Point3D(x, y)
-        Dim v2 As New Point3D(x, screenPosition.Y - 6)
-        Dim v3 As New Point3D(z, screenPosition.Y - 6)
+        Dim v0 As New Point3D(left, top)
+        Dim v1 As New Point3D(right, top)
+        Dim v2 As New Point3D(right, screenPosition.Y - 6)
+        Dim v3 As New Point3D(left, screenPosition.Y - 6)
 
         RenderContext.DrawLines(New Point3D() {v3, v1, v0, v2})
     End Sub
