@@ -1259,8 +1259,8 @@ Namespace ProjectTree
                 .ForeColor = Color.FromArgb(255, 0, 21, 110),
                 .BackColor = SystemColors.ControlLight,
                 .PaddingLeft = 10,
-                .BorderType = CType(1, eBorderType),
-                .BorderSide = CType(8, eBorderSide)
+                .BorderType = eBorderType.SingleLine,
+                .BorderSide = eBorderSide.Bottom
             }
 
             'Add the sub-menu

@@ -647,106 +647,106 @@ Public Class ProjectTreeControl
     ''' Builds the row for one project node and all its descendants by recursion. Children are built
     ''' before the row's own expanded state is set.
     ''' </summary>
-    Private Function CreateUINode(ByVal o As AbstractProjectTreeNode) As ProjectTreeRow
-        Dim node As NodeDefaults = Nothing
-        Dim node_type As Type = o.GetType()
+    Private Function CreateUINode(ByVal modelNode As AbstractProjectTreeNode) As ProjectTreeRow
+        Dim rowDefaults As NodeDefaults = Nothing
+        Dim node_type As Type = modelNode.GetType()
         ' These three use exact type equality, so a subclass of these generic nodes does not match
         ' here and falls through to the later TypeOf tests.
         If node_type = GetType(GenericProjectTreeNode(Of Rock)) Then
-            node = OreNode
+            rowDefaults = OreNode
         ElseIf node_type = GetType(GenericProjectTreeNode(Of Explosive)) Then
-            node = ExplosiveNode
+            rowDefaults = ExplosiveNode
         ElseIf node_type = GetType(GenericProjectTreeNode(Of Mine)) Then
-            node = MineNode
+            rowDefaults = MineNode
         ElseIf node_type = GetType(MeshCollectionTreeNode) Then
-            node = MeshContainerNode
-        ElseIf TypeOf o Is ProjectTreeRoot Then
-            node = ProjectNode
-        ElseIf TypeOf o Is MeshGroupCollectionTreeNode Then
-            node = MeshGroupContainerNode
-        ElseIf TypeOf o Is PathGroupCollectionTreeNode Then
-            node = PathGroupContainerNode
-        ElseIf TypeOf o Is PlaneGroupCollectionTreeNode Then
-            node = PlaneGroupContainerNode
-        ElseIf TypeOf o Is MeshProjectTreeNode Then
-            node = MeshNode
-        ElseIf TypeOf o Is PointAssetGroupCollectionTreeNode Then
-            node = PointAssetGroupNode
-        ElseIf TypeOf o Is CollectionTreeNode Then
-            node = GeneralContainerNode
-        ElseIf TypeOf o Is CADPathTreeNode Then
-            node = PathNode
-        ElseIf TypeOf o Is RingSetTreeNode Then
-            node = RingSetContainerNode
-        ElseIf TypeOf o Is GenericProjectTreeNode(Of Ring) Then
-            node = RingNode
-        ElseIf TypeOf o Is ReferenceLineProjectTreeNode Then
-            node = ReferenceLineNode
-        ElseIf TypeOf o Is ReportTreeNode Then
-            node = ReportNode
-        ElseIf TypeOf o Is ScenarioTreeNode Then
-            node = ScenarioNode
-        ElseIf TypeOf o Is GenericProjectTreeNode(Of Blast) Then
-            node = BlastNode
-        ElseIf TypeOf o Is RingCollectionTreeNode Then
-            node = RingCollectionNode
-        ElseIf TypeOf o Is BlockModelProjectTreeNode Then
-            node = BlockModelNode
-        ElseIf TypeOf o Is ComparisonProjectTreeNode Then
-            node = ComparisonNode
-        ElseIf TypeOf o Is CostsAppliedProjectTreeNode Then
-            node = CostsAppliedNode
+            rowDefaults = MeshContainerNode
+        ElseIf TypeOf modelNode Is ProjectTreeRoot Then
+            rowDefaults = ProjectNode
+        ElseIf TypeOf modelNode Is MeshGroupCollectionTreeNode Then
+            rowDefaults = MeshGroupContainerNode
+        ElseIf TypeOf modelNode Is PathGroupCollectionTreeNode Then
+            rowDefaults = PathGroupContainerNode
+        ElseIf TypeOf modelNode Is PlaneGroupCollectionTreeNode Then
+            rowDefaults = PlaneGroupContainerNode
+        ElseIf TypeOf modelNode Is MeshProjectTreeNode Then
+            rowDefaults = MeshNode
+        ElseIf TypeOf modelNode Is PointAssetGroupCollectionTreeNode Then
+            rowDefaults = PointAssetGroupNode
+        ElseIf TypeOf modelNode Is CollectionTreeNode Then
+            rowDefaults = GeneralContainerNode
+        ElseIf TypeOf modelNode Is CADPathTreeNode Then
+            rowDefaults = PathNode
+        ElseIf TypeOf modelNode Is RingSetTreeNode Then
+            rowDefaults = RingSetContainerNode
+        ElseIf TypeOf modelNode Is GenericProjectTreeNode(Of Ring) Then
+            rowDefaults = RingNode
+        ElseIf TypeOf modelNode Is ReferenceLineProjectTreeNode Then
+            rowDefaults = ReferenceLineNode
+        ElseIf TypeOf modelNode Is ReportTreeNode Then
+            rowDefaults = ReportNode
+        ElseIf TypeOf modelNode Is ScenarioTreeNode Then
+            rowDefaults = ScenarioNode
+        ElseIf TypeOf modelNode Is GenericProjectTreeNode(Of Blast) Then
+            rowDefaults = BlastNode
+        ElseIf TypeOf modelNode Is RingCollectionTreeNode Then
+            rowDefaults = RingCollectionNode
+        ElseIf TypeOf modelNode Is BlockModelProjectTreeNode Then
+            rowDefaults = BlockModelNode
+        ElseIf TypeOf modelNode Is ComparisonProjectTreeNode Then
+            rowDefaults = ComparisonNode
+        ElseIf TypeOf modelNode Is CostsAppliedProjectTreeNode Then
+            rowDefaults = CostsAppliedNode
             ' The analyzer option is re-applied on every rebuild, which is how an AllowAnalyzer
             ' change reaches these nodes.
-            Dim costs_options As IContainsAnalyzerOptions = TryCast(o, IContainsAnalyzerOptions)
+            Dim costs_options As IContainsAnalyzerOptions = TryCast(modelNode, IContainsAnalyzerOptions)
             If costs_options IsNot Nothing Then
                 costs_options.EnableAnalyzer = AllowAnalyzer
             End If
-        ElseIf TypeOf o Is CommentsTreeNode Then
-            node = TextNode
-        ElseIf TypeOf o Is DrillRigTreeNode Then
-            node = DrillNode
-        ElseIf TypeOf o Is RingSetReferenceLineTreeNode Then
-            node = RingSetReferenceLineNode
-        ElseIf TypeOf o Is BlockModelEvaluationTreeNode Then
-            node = BlockModelEvaluationNode
-        ElseIf TypeOf o Is RingMeshResultsTreeNode Then
-            node = RingMeshResultsNode
-        ElseIf TypeOf o Is CADPlaneTreeNode Then
-            node = PlaneNode
-        ElseIf TypeOf o Is BreakMeshTreeNode Then
-            node = MeshNode
-        ElseIf TypeOf o Is ScalarFieldEntityTreeNode Then
-            node = ScalarFieldNode
-            Dim field_options As IContainsAnalyzerOptions = TryCast(o, IContainsAnalyzerOptions)
+        ElseIf TypeOf modelNode Is CommentsTreeNode Then
+            rowDefaults = TextNode
+        ElseIf TypeOf modelNode Is DrillRigTreeNode Then
+            rowDefaults = DrillNode
+        ElseIf TypeOf modelNode Is RingSetReferenceLineTreeNode Then
+            rowDefaults = RingSetReferenceLineNode
+        ElseIf TypeOf modelNode Is BlockModelEvaluationTreeNode Then
+            rowDefaults = BlockModelEvaluationNode
+        ElseIf TypeOf modelNode Is RingMeshResultsTreeNode Then
+            rowDefaults = RingMeshResultsNode
+        ElseIf TypeOf modelNode Is CADPlaneTreeNode Then
+            rowDefaults = PlaneNode
+        ElseIf TypeOf modelNode Is BreakMeshTreeNode Then
+            rowDefaults = MeshNode
+        ElseIf TypeOf modelNode Is ScalarFieldEntityTreeNode Then
+            rowDefaults = ScalarFieldNode
+            Dim field_options As IContainsAnalyzerOptions = TryCast(modelNode, IContainsAnalyzerOptions)
             If field_options IsNot Nothing Then
                 field_options.EnableAnalyzer = AllowAnalyzer
             End If
-        ElseIf TypeOf o Is PointAssetTreeNode Then
-            node = PointAssetNode
+        ElseIf TypeOf modelNode Is PointAssetTreeNode Then
+            rowDefaults = PointAssetNode
         Else
             ' An unsupported node type anywhere in the model aborts the whole rebuild, not just
             ' that row.
-            Throw New Exception(String.Format("The project tree does not support node type '{0}'.", o.GetType().Name))
+            Throw New Exception(String.Format("The project tree does not support node type '{0}'.", modelNode.GetType().Name))
         End If
 
-        Dim left = If(TypeOf node Is ContainerNodeDefaults, New ContainerTreeRow(o, DirectCast(node, ContainerNodeDefaults)), New ProjectTreeRow(o, node))
-        For Each child In o.Children
-            left.Nodes.Add(CreateUINode(child))
+        Dim row = If(TypeOf rowDefaults Is ContainerNodeDefaults, New ContainerTreeRow(modelNode, DirectCast(rowDefaults, ContainerNodeDefaults)), New ProjectTreeRow(modelNode, rowDefaults))
+        For Each child In modelNode.Children
+            row.Nodes.Add(CreateUINode(child))
         Next
 
         ' New rows take the control's current enabled state, so a rebuild while disabled keeps
         ' every row disabled.
-        left.Enabled = MyBase.Enabled
+        row.Enabled = MyBase.Enabled
 
         ' A saved expand state overrides the project node's own Expanded value.
-        If (Me._saveNodeExpandState IsNot Nothing) AndAlso Me._saveNodeExpandState.ContainsKey(o) Then
-            left.Expanded = Me._saveNodeExpandState.Item(o)
+        If (Me._saveNodeExpandState IsNot Nothing) AndAlso Me._saveNodeExpandState.ContainsKey(modelNode) Then
+            row.Expanded = Me._saveNodeExpandState.Item(modelNode)
         Else
-            left.Expanded = o.Expanded
+            row.Expanded = modelNode.Expanded
         End If
 
-        Return left
+        Return row
     End Function
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
