@@ -188,25 +188,25 @@ Public NotInheritable Class IREDES
 
         ' The matrix defaults to identity, so the document always carries a 4 by 4 block even when
         ' no transformation is requested.
-        Dim M = UUBase.Matrix4.Identity
-        Dim g2 As Double(,) = (ring.GetTransform)
+        Dim transformMatrix = UUBase.Matrix4.Identity
+        Dim ringTransform As Double(,) = (ring.GetTransform)
         Dim descriptor = New Ring(ring)
         ' The holes are written already moved by the ring's transform, not in the ring's own
         ' frame.
-        descriptor.Holes.AddRange(ring.Holes.transfrom(g2))
+        descriptor.Holes.AddRange(ring.Holes.transfrom(ringTransform))
         If include_slot_holes Then
-            descriptor.SlotHoles.AddRange(ring.SlotHoles.transfrom(g2))
+            descriptor.SlotHoles.AddRange(ring.SlotHoles.transfrom(ringTransform))
         End If
         Dim holes As List(Of Hole) = descriptor.Holes
         ' With the flag set, the same transform already applied to the holes is also written, so a
         ' reader can tell which frame the holes are in.
         If (includeTransformationMatrix) Then 'include transformation
-            M = New UUBase.Matrix4(ring.GetTransform)
+            transformMatrix = New UUBase.Matrix4(ring.GetTransform)
         End If
 
 
 
-        Dim m_as_matrix = M.Rows
+        Dim m_as_matrix = transformMatrix.Rows
         Dim doc As XDocument = Nothing
         ' Pattern-centre convention unless the caller asks for LHS.
         Dim coord As String = IREDES_A_point_of_the_pattern_centrum_with_Z_1
