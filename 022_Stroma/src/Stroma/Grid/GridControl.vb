@@ -734,10 +734,10 @@ Partial Public Class GridControl
 
 		UU_UnitGrid1.PrimaryGrid.ClearSelectedRows()
 		If hasData Then
-			For Each tmp As GridElement In UU_UnitGrid1.PrimaryGrid.Rows
+			For Each element As GridElement In UU_UnitGrid1.PrimaryGrid.Rows
 				' Every entry in Rows must be a GridRow, otherwise DirectCast throws
 				' InvalidCastException.
-				Dim rowToSelect As GridRow = DirectCast(tmp, GridRow)
+				Dim rowToSelect As GridRow = DirectCast(element, GridRow)
 				If rowToSelect.DataItem IsNot Nothing Then
 					If rowToSelect.DataItem.Equals(item) Then
 						UU_UnitGrid1.PrimaryGrid.SetSelected(rowToSelect, True)
@@ -792,8 +792,8 @@ Partial Public Class GridControl
 		If item Is Nothing Then
 			UU_UnitGrid1.PrimaryGrid.ClearSelectedRows()
 		Else
-			For Each tmp As GridElement In UU_UnitGrid1.PrimaryGrid.Rows
-				Dim rowToSelect As GridRow = DirectCast(tmp, GridRow)
+			For Each element As GridElement In UU_UnitGrid1.PrimaryGrid.Rows
+				Dim rowToSelect As GridRow = DirectCast(element, GridRow)
 				If rowToSelect.DataItem IsNot Nothing AndAlso rowToSelect.DataItem.Equals(item) Then
 					UU_UnitGrid1.PrimaryGrid.SetSelected(rowToSelect, True)
 				Else
@@ -935,10 +935,10 @@ Partial Public Class GridControl
 	''' matching row is set, and an item with no row changes nothing.
 	''' </summary>
 	Public Sub setCheckState(item As Object, checkState As System.Windows.Forms.CheckState)
-		For Each tmp As GridElement In UU_UnitGrid1.PrimaryGrid.Rows
-			Dim tmp_row As GridRow = DirectCast(tmp, GridRow)
-			If tmp_row.DataItem Is item Then
-				tmp_row.Checked = CheckStateToBool(checkState)
+		For Each element As GridElement In UU_UnitGrid1.PrimaryGrid.Rows
+			Dim row As GridRow = DirectCast(element, GridRow)
+			If row.DataItem Is item Then
+				row.Checked = CheckStateToBool(checkState)
 			End If
 		Next
 	End Sub
@@ -948,10 +948,10 @@ Partial Public Class GridControl
 	''' Indeterminate.
 	''' </summary>
 	Public Function getCheckState(item As Object) As System.Windows.Forms.CheckState
-		For Each tmp As GridElement In UU_UnitGrid1.PrimaryGrid.Rows
-			Dim tmp_row As GridRow = DirectCast(tmp, GridRow)
-			If tmp_row.DataItem Is item Then
-				Return BoolToCheckState(tmp_row.Checked)
+		For Each element As GridElement In UU_UnitGrid1.PrimaryGrid.Rows
+			Dim row As GridRow = DirectCast(element, GridRow)
+			If row.DataItem Is item Then
+				Return BoolToCheckState(row.Checked)
 			End If
 		Next
 		Throw New Exception("Requested item not found in rows")

@@ -141,13 +141,13 @@ Namespace Stroma.Grid.Controls
       If Double.TryParse(e.FormattedValue, v) Then
         If TypeOf e.GridCell.Value Is Double Then
           If TypeOf e.GridCell.GridColumn Is RoundingColumn Then
-            Dim col2 As RoundingColumn
-            col2 = CType(e.GridCell.GridColumn, RoundingColumn)
-            e.FormattedValue = FormatValue(v, col2)
+            Dim roundingCol As RoundingColumn
+            roundingCol = CType(e.GridCell.GridColumn, RoundingColumn)
+            e.FormattedValue = FormatValue(v, roundingCol)
           ElseIf TypeOf e.GridCell.GridColumn Is AngleGridColumn Then
-            Dim col3 As AngleGridColumn
-            col3 = CType(e.GridCell.GridColumn, AngleGridColumn)
-            e.FormattedValue = FormatValue(v, col3)
+            Dim angleCol As AngleGridColumn
+            angleCol = CType(e.GridCell.GridColumn, AngleGridColumn)
+            e.FormattedValue = FormatValue(v, angleCol)
           End If
         End If
       End If
@@ -385,16 +385,16 @@ Namespace Stroma.Grid.Controls
       ' converted before formatting. For example, with a converter mapping 1 base unit to 1000
       ' display units, a stored 0.0025 is shown as 2.5.
       If TypeOf col Is UnitColumn And Not _DisplayBaseUnits Then
-        Dim dcol As UnitColumn
-        dcol = CType(col, UnitColumn)
-        If dcol.RoundingProvider Is Nothing Then
+        Dim unitCol As UnitColumn
+        unitCol = CType(col, UnitColumn)
+        If unitCol.RoundingProvider Is Nothing Then
           Dim v As Double
-          v = dcol.UnitConverter.ConvertFromBase(value)
+          v = unitCol.UnitConverter.ConvertFromBase(value)
           formattedValue = v.ToString
         Else
           ' Rounding is applied after conversion, so the rounding provider works on display-unit
           ' values.
-          formattedValue = dcol.RoundingProvider.RoundToString(dcol.UnitConverter.ConvertFromBase(value))
+          formattedValue = unitCol.RoundingProvider.RoundToString(unitCol.UnitConverter.ConvertFromBase(value))
         End If
       Else
         formattedValue = MyBase.FormatValue(value, col)
