@@ -310,8 +310,7 @@ Partial Public Class CADMesh
         dd_block_reference.EntityData = Me
 
         Me.viewport = viewport
-        Dim ddEntity = dd_block_reference
-        Return ddEntity
+        Return dd_block_reference
     End Function
 
     Private Function ILocalCADEntity_devDeptEntity(ByVal viewport As CADViewportWithOverlay) As devDept.Eyeshot.Entities.Entity Implements ILocalCADEntity.devDeptEntity

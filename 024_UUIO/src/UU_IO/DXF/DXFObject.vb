@@ -164,8 +164,7 @@ Public MustInherit Class DXFObject
         If token Is Nothing Then
             Return False
         Else
-            Dim result As Boolean = IsGroupCodeAndValue(group_code, token.GroupCode, value, token.Value)
-            Return result
+            Return IsGroupCodeAndValue(group_code, token.GroupCode, value, token.Value)
         End If
     End Function
 
