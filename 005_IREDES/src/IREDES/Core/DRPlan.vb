@@ -347,15 +347,15 @@ Namespace IREDES.Core
 
             If Me.HolesToDrillCoordinateSystem Then
                 ' map the holes to the drill coordinate system
-                Dim holes2 As List(Of Hole) = New List(Of Hole)
+                Dim transformedHoles As List(Of Hole) = New List(Of Hole)
                 For Each drillHole In holes
                     ' Each hole is passed through the current TransformationMatrix, and the
                     ' results are collected into a separate list.
-                    holes2.Add(drillHole.transform(Me.TransformationMatrix))
+                    transformedHoles.Add(drillHole.transform(Me.TransformationMatrix))
                 Next
 
                 ' use the transformed holes
-                holes = holes2
+                holes = transformedHoles
             End If
 
             Return holes
@@ -371,23 +371,23 @@ Namespace IREDES.Core
             If Me.Ring.TunnelOutLines Is Nothing Then Return Nothing
 
             ' Create an outline list
-            Dim holes As List(Of Line) = New List(Of Line)
-            holes.AddRange(Me.Ring.TunnelOutLines)
+            Dim outlines As List(Of Line) = New List(Of Line)
+            outlines.AddRange(Me.Ring.TunnelOutLines)
 
             If Me.HolesToDrillCoordinateSystem Then
                 ' map the outlines to the drill coordinate system
-                Dim holes2 As List(Of Line) = New List(Of Line)
-                For Each outline In holes
+                Dim transformedOutlines As List(Of Line) = New List(Of Line)
+                For Each outline In outlines
                     ' Outlines use the same matrix as the holes, so both stay in one coordinate
                     ' system.
-                    holes2.Add(outline.transform(Me.TransformationMatrix))
+                    transformedOutlines.Add(outline.transform(Me.TransformationMatrix))
                 Next
 
                 ' use the transformed outlines
-                holes = holes2
+                outlines = transformedOutlines
             End If
 
-            Return holes
+            Return outlines
         End Function
     End Class
 
