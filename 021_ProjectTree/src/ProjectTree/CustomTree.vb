@@ -472,23 +472,23 @@ Namespace ProjectTree
                 Return {}
             End If
 
-            Dim tButton As New ContextMenuItem(Me.ContextMenuBar, ResourceStrings.str_Display_All) With {
+            Dim showAllButton As New ContextMenuItem(Me.ContextMenuBar, ResourceStrings.str_Display_All) With {
                 .GroupName = NodeClass.CollectionTreeNode.GROUP_SHOWHIDE,
                 .Image = ResourceImages.item_show_16x16
             }
 
             ' The handlers capture this collection node, so they act on it even if the selection
             ' changes before the click.
-            AddHandler tButton.Click, Sub() collectionNode.ShowAllNodes()
+            AddHandler showAllButton.Click, Sub() collectionNode.ShowAllNodes()
 
-            Dim tButton2 As New ContextMenuItem(Me.ContextMenuBar, ResourceStrings.str_Hide_All) With {
+            Dim hideAllButton As New ContextMenuItem(Me.ContextMenuBar, ResourceStrings.str_Hide_All) With {
                 .GroupName = NodeClass.CollectionTreeNode.GROUP_SHOWHIDE,
                 .Image = ResourceImages.item_hide_16x16
             }
 
-            AddHandler tButton2.Click, Sub() collectionNode.HideAllNodes()
+            AddHandler hideAllButton.Click, Sub() collectionNode.HideAllNodes()
 
-            Return {tButton, tButton2}
+            Return {showAllButton, hideAllButton}
         End Function
 
         ''' <summary>

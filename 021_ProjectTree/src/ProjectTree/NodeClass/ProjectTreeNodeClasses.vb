@@ -111,14 +111,14 @@ Namespace ProjectTree.NodeClass
         ''' so later tree changes do not alter it.
         ''' </summary>
         Public Function FlatChildren() As ObjectModel.ReadOnlyCollection(Of AbstractProjectTreeNode)
-            Dim l As New List(Of AbstractProjectTreeNode)
+            Dim descendants As New List(Of AbstractProjectTreeNode)
             For Each treeNode In Me.Children
-                l.Add(treeNode)
+                descendants.Add(treeNode)
                 If treeNode.ChildCount > 0 Then
-                    l.AddRange(treeNode.FlatChildren)
+                    descendants.AddRange(treeNode.FlatChildren)
                 End If
             Next
-            Return l.AsReadOnly
+            Return descendants.AsReadOnly
         End Function
         ''' <summary>
         ''' The parent and root are set on the new node, and pushed through its whole subtree,
