@@ -575,13 +575,13 @@ Partial Public Class CADMesh
     Public Function transform(ByVal transformation As Double(,)) As CADMesh
         Dim transformed_mesh = MyBase.transform(transformation)
         Dim result = New CADMesh(transformed_mesh, Me.Color)
-        Dim transform2 = New devDept.Geometry.Transformation(transformation)
+        Dim devDeptTransformation = New devDept.Geometry.Transformation(transformation)
         If _devMesh IsNot Nothing Then
             ' An existing cached entity is cloned and moved with the same matrix, so the result
             ' does not rebuild it. Only the color is carried over. Visibility, brightness and
             ' selection start fresh.
             result._devMesh = CType(_devMesh.Clone, devDept.Eyeshot.Entities.Mesh)
-            result._devMesh.TransformBy(transform2)
+            result._devMesh.TransformBy(devDeptTransformation)
         End If
         Return result
     End Function
