@@ -163,11 +163,11 @@ Namespace UU_IO.Datamine.Readers
                 End If
             Next
 
-            Dim l = New List(Of DatamineRing)
+            Dim ringList = New List(Of DatamineRing)
             For Each kvp In parsedRings
-                l.Add(kvp.Value)
+                ringList.Add(kvp.Value)
             Next
-            Return l
+            Return ringList
         End Function
 
     End Class
