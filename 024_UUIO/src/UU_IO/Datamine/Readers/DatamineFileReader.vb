@@ -243,7 +243,7 @@ Public Class DatamineFileReader
         Fields = New List(Of DMFieldColumn)
 
         For count As Integer = 1 To CInt(DataDefinitions(DataModel.FieldNFields))
-            Dim fieldName As String = New String(reader.ReadChars(8))
+            Dim fieldName As String = New String(reader.ReadChars(DATAMINE_FIELD_BYTES_SIZE))
             Dim fieldType As String = New String(reader.ReadChars(4))
             Dim [implicit] As Integer = CInt(reader.ReadSingle)
             Dim fieldWidth As Integer = CInt(reader.ReadSingle)
@@ -279,7 +279,7 @@ Public Class DatamineFileReader
         Dim free As Integer = DATAFILE_BLOCK_LENGTH - blockStart
         reader.BaseStream.Seek(DATAMINE_NUMBER_BYTES_SIZE * free, SeekOrigin.Current)
 
-        If reader.BaseStream.Position / DATAMINE_NUMBER_BYTES_SIZE <> 512 Then
+        If reader.BaseStream.Position / DATAMINE_NUMBER_BYTES_SIZE <> DATAFILE_BLOCK_LENGTH Then
             Throw New Exception(String.Format("Data file, table, not starting on a 512 bytes boundary: {0}", (reader.BaseStream.Position / DATAMINE_NUMBER_BYTES_SIZE).ToString))
         End If
 
@@ -439,7 +439,7 @@ Public Class DatamineFileReader
         Fields = New List(Of DMFieldColumn)
 
         For count As Integer = 1 To CInt(DataDefinitions(DataModel.FieldNFields))
-            Dim fieldName As String = ReadString(reader, 8)
+            Dim fieldName As String = ReadString(reader, DATAMINE_FIELD_BYTES_SIZE)
             Dim fieldType As String = ReadString(reader, 4)
             Dim [implicit] As Integer = ReadInt(reader)
             ReadInt(reader)
