@@ -571,16 +571,16 @@ Namespace ProjectTree
             ' below 255.
             transparencyButton.Checked = (From c In containerNodes Where c.Color.A = 255).Count = 0
 
-            Dim cButton As Bitmap = ResourceImages.color_swatch_16x16
+            Dim swatchImage As Bitmap = ResourceImages.color_swatch_16x16
 
             If TypeOf containerNodes(0) Is NodeClass.CADPathTreeNode Then
-                cButton = ResourceImages.color_swatch_16x16
+                swatchImage = ResourceImages.color_swatch_16x16
             End If
 
             ' Create the colour button
             Dim swatchButton As New ContextMenuItem(Me.ContextMenuBar, ResourceStrings.str_Change_Colour) With {
                 .GroupName = NodeClass.CollectionTreeNode.GROUP_COLOUR,
-                .Image = cButton
+                .Image = swatchImage
             }
 
             AddHandler swatchButton.Click,
@@ -774,7 +774,7 @@ Namespace ProjectTree
             Dim menuVoid As ContextMenuItem
             Dim menuOreContacts As ContextMenuItem
             Dim menuMeshGroup As ContextMenuItem
-            Dim mOther As ContextMenuItem
+            Dim menuUnspecified As ContextMenuItem
 
             ' The empty check also guards the containerNodes(0) lookup in the Select Case below.
             If containerNodes.Count = 0 Then
@@ -838,7 +838,7 @@ Namespace ProjectTree
                     Next
                 End Sub
 
-            mOther = New ContextMenuItem(Me.ContextMenuBar, ResourceStrings.str_None) With {
+            menuUnspecified = New ContextMenuItem(Me.ContextMenuBar, ResourceStrings.str_None) With {
                 .GroupName = NodeClass.MeshProjectTreeNode.GROUP_MESHTYPE,
                 .OptionGroup = NodeClass.MeshProjectTreeNode.GROUP_MESHTYPE_OPTION,
                 .Enabled = Not ReadOnlyMode,
@@ -846,7 +846,7 @@ Namespace ProjectTree
             }
 
             ' None begins the separated group under its own GroupName.
-            With mOther
+            With menuUnspecified
                 ' Define the start of the group
                 .BeginGroup = True
                 .GroupName = NodeClass.MeshProjectTreeNode.GROUP_MESHTYPE
@@ -879,7 +879,7 @@ Namespace ProjectTree
 
                 Case NodeClass.MeshProjectTreeNode.MeshTypeValues.Unspecified
                     If (From c In containerNodes Where (c.MeshType = NodeClass.MeshProjectTreeNode.MeshTypeValues.Unspecified)).Count = containerNodes.Count Then
-                        mOther.Checked = True
+                        menuUnspecified.Checked = True
                     End If
 
             End Select
@@ -890,7 +890,7 @@ Namespace ProjectTree
                     menuVoid,
                     menuMeshGroup,
                     menuOreContacts,
-                    mOther
+                    menuUnspecified
                 })
 
             ' Return the toptions
@@ -1174,51 +1174,51 @@ Namespace ProjectTree
         ''' <param name="mousePosition"></param>
         ''' <remarks></remarks>
         Private Function OnHandlePopup(ByVal mousePosition As ProjectTreeRow) As ButtonItem
-            Dim newToptions As ButtonItem
+            Dim contextPopup As ButtonItem
 
             If mousePosition Is Nothing Then
                 Return Nothing
             End If
 
             ' Create the base node for the Context menu
-            newToptions = New ButtonItem(ResourceStrings.strContextMenuTitle)
+            contextPopup = New ButtonItem(ResourceStrings.strContextMenuTitle)
 
             ' Add the context menu setup
-            newToptions.PopupFont = Me.ContextMenuBar.Font
+            contextPopup.PopupFont = Me.ContextMenuBar.Font
 
             ' The handler is attached before any items are added, so each addition gets group
             ' separators and styling as it arrives.
-            AddHandler newToptions.SubItemsChanged, AddressOf OnSubItemsChanged
+            AddHandler contextPopup.SubItemsChanged, AddressOf OnSubItemsChanged
 
-            newToptions.SubItems.AddRange(GetShowAll(mousePosition.ProjectNode))
+            contextPopup.SubItems.AddRange(GetShowAll(mousePosition.ProjectNode))
             ' Apart from Display All and Rename, these commands act on the whole selection via
             ' GetAll, not only the clicked row.
-            newToptions.SubItems.AddRange(GetShowHide(GetAll(Of NodeClass.IVisibleChangeable)()))
-            newToptions.SubItems.AddRange(GetColourSet(GetAll(Of NodeClass.IColorizable)()))
+            contextPopup.SubItems.AddRange(GetShowHide(GetAll(Of NodeClass.IVisibleChangeable)()))
+            contextPopup.SubItems.AddRange(GetColourSet(GetAll(Of NodeClass.IColorizable)()))
 
             ' Add the meshes for display and rename
-            newToptions.SubItems.AddRange(GetMeshSet(GetAll(Of NodeClass.ISecondaryMeshDisplay)(), True))
+            contextPopup.SubItems.AddRange(GetMeshSet(GetAll(Of NodeClass.ISecondaryMeshDisplay)(), True))
             If AllowRename Then
-                newToptions.SubItems.AddRange(GetRename(mousePosition, mousePosition.ProjectNode))
+                contextPopup.SubItems.AddRange(GetRename(mousePosition, mousePosition.ProjectNode))
             End If
 
             'Mesh information
             If AllowMeshAssignment Then
-                newToptions.SubItems.AddRange(GetMeshGroupSet(GetAll(Of NodeClass.IClassifyMesh)()))
+                contextPopup.SubItems.AddRange(GetMeshGroupSet(GetAll(Of NodeClass.IClassifyMesh)()))
             End If
 
-            newToptions.SubItems.AddRange(GetDelete(GetAll(Of NodeClass.IDeleteable)()))
+            contextPopup.SubItems.AddRange(GetDelete(GetAll(Of NodeClass.IDeleteable)()))
 
             If AllowActions Then
-                newToptions.SubItems.AddRange(GetActions(GetAll(Of NodeClass.ISupportsActions)()))
+                contextPopup.SubItems.AddRange(GetActions(GetAll(Of NodeClass.ISupportsActions)()))
             End If
 
             ' Raised after the menu is built so subscribers can change its items. Only the
             ' single-node menu raises it.
-            RaiseEvent BeforeContextPopup(Me, New ProjectTreeBeforeContextPopupEventArgs(mousePosition.ProjectNode, newToptions, Me.ContextMenuBar))
+            RaiseEvent BeforeContextPopup(Me, New ProjectTreeBeforeContextPopupEventArgs(mousePosition.ProjectNode, contextPopup, Me.ContextMenuBar))
 
             ' Return the menu
-            Return newToptions
+            Return contextPopup
         End Function
 
         ''' <summary>
@@ -1270,11 +1270,11 @@ Namespace ProjectTree
             selectedItemsLabel.SubItems.AddRange(GetShowHide(GetAll(Of NodeClass.IVisibleChangeable)()))
 
             'Colourise
-            Dim cForms = GetColourSet(GetAll(Of NodeClass.IColorizable)())
+            Dim colourItems = GetColourSet(GetAll(Of NodeClass.IColorizable)())
             ' This menu has no SubItemsChanged handler, so the colour commands are separated by
             ' hand.
-            If cForms.Count > 0 Then cForms(0).BeginGroup = True
-            selectedItemsLabel.SubItems.AddRange(cForms)
+            If colourItems.Count > 0 Then colourItems(0).BeginGroup = True
+            selectedItemsLabel.SubItems.AddRange(colourItems)
 
             selectedItemsLabel.SubItems.AddRange(GetMeshSet(GetAll(Of NodeClass.ISecondaryMeshDisplay)(), False))
             ' Here only MeshProjectTreeNode instances are offered classification, while the
