@@ -19,10 +19,10 @@ Partial Public Class CADViewportControl
                     ' Walk backwards so RemoveAt(i) does not shift the entries still to be
                     ' visited.
                     For i As Integer = _linearPaths.Count - 1 To 0 Step -1
-                        Dim Entity As LinearPath = _linearPaths(i)
+                        Dim outline As LinearPath = _linearPaths(i)
                         ' Only outlines whose EntityData is this exact mesh instance are dropped.
                         ' Outlines of other meshes stay.
-                        If TypeOf (Entity.EntityData) Is CADMesh AndAlso CType(Entity.EntityData, CADMesh) Is mesh Then
+                        If TypeOf (outline.EntityData) Is CADMesh AndAlso CType(outline.EntityData, CADMesh) Is mesh Then
                             ' The outline's clone (found by its mesh) is taken out of _block and
                             ' the outline out of the tracking list together, so the two stay in step.
                             _block.Entities.Remove(_block.Entities.FirstOrDefault(Function(c) c.EntityData Is mesh))
@@ -75,8 +75,8 @@ Partial Public Class CADViewportControl
             CADViewport.Entities.Remove(mesh.BlockReference)
             If GetSectionViewEnabled() Or _workingPlaneLocked Then
                 For i As Integer = _linearPaths.Count - 1 To 0 Step -1
-                    Dim Entity As LinearPath = _linearPaths(i)
-                    If TypeOf (Entity.EntityData) Is CADMesh AndAlso CType(Entity.EntityData, CADMesh) Is mesh Then
+                    Dim outline As LinearPath = _linearPaths(i)
+                    If TypeOf (outline.EntityData) Is CADMesh AndAlso CType(outline.EntityData, CADMesh) Is mesh Then
                         _block.Entities.Remove(_block.Entities.FirstOrDefault(Function(c) c.EntityData Is mesh))
                         _linearPaths.RemoveAt(i)
                     End If
