@@ -80,8 +80,8 @@ Namespace UU_IO.Datamine.Writers
                 If (thisRecord + 1) Mod RecordsPerRecord = 0 Then
                     ' Pads each full block to 512 words, e.g. 10 words per record gives 50
                     ' records, 500 words and 12 pad words; a partial last block gets no padding.
-                    Dim X As Integer = 512 - (RecordsPerRecord * WordsPerRecord)
-                    For Y As Integer = 1 To X
+                    Dim padWords As Integer = 512 - (RecordsPerRecord * WordsPerRecord)
+                    For Y As Integer = 1 To padWords
                         bw.Write(New Byte(7) {})
                     Next
                 End If
