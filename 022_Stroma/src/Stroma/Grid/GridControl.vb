@@ -183,12 +183,12 @@ Partial Public Class GridControl
 			' the list can mix data items and rows.
 			Dim res As New List(Of Object)()
 			For Each item As GridElement In UU_UnitGrid1.GetSelectedElements()
-				Dim tr As GridRow = TryCast(item, GridRow)
-				If (tr IsNot Nothing) Then
-					If (tr.DataItem IsNot Nothing) Then
-						res.Add(tr.DataItem)
+				Dim row As GridRow = TryCast(item, GridRow)
+				If (row IsNot Nothing) Then
+					If (row.DataItem IsNot Nothing) Then
+						res.Add(row.DataItem)
 					Else
-						res.Add(tr)
+						res.Add(row)
 					End If
 				End If
 			Next
