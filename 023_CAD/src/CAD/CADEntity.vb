@@ -436,11 +436,11 @@ Public MustInherit Class CADEntity
 
     Friend Sub ApplySection(viewport As CADViewportWithOverlay)
         Me._viewport = viewport
-        Dim UnitySection As Plane3
+        Dim sectionPlane As Plane3
         Dim plane As devDept.Geometry.Plane = viewport.workingPlane
         ' The section plane passes through the working plane origin, with the working plane's Z
         ' axis as its normal.
-        UnitySection = New Plane3(New Point3(plane.Origin.ToArray), New Vector3(plane.AxisZ.ToArray))
+        sectionPlane = New Plane3(New Point3(plane.Origin.ToArray), New Vector3(plane.AxisZ.ToArray))
 
         ' Takes the full view out so only the cut view shows.
         If _blockRef IsNot Nothing Then
@@ -457,7 +457,7 @@ Public MustInherit Class CADEntity
         ' always redrawn.
         _blockNameSliced = uniqueNameSliced()
         _entities = New Block(_blockNameSliced)
-        drawSliced(UnitySection)
+        drawSliced(sectionPlane)
 
         Me._EntitiesSliced = _entities
         Me._entities = Nothing
