@@ -26,32 +26,32 @@ Namespace ProjectTree
         End Property
 
         Protected Overridable Sub AddCell()
-            Dim testCell As DevComponents.AdvTree.Cell = Nothing
+            Dim rowCell As DevComponents.AdvTree.Cell = Nothing
 
             ' Order matters: an inactive RingSetTreeNode falls through to the later type checks.
             If (TypeOf Me._node Is ProjectTree.NodeClass.RingSetTreeNode AndAlso CType(Me._node, ProjectTree.NodeClass.RingSetTreeNode).Active) Then
-                testCell = New ColorGlyphAndActiveCell(Me, Me.ProjectNode.Text, Me._defaults.getIcon(Me._node.Status, (Me._node.Enabled And Enabled)), System.Drawing.Color.FromArgb(0, 0, 0, 0), System.Drawing.Color.Blue, True)
+                rowCell = New ColorGlyphAndActiveCell(Me, Me.ProjectNode.Text, Me._defaults.getIcon(Me._node.Status, (Me._node.Enabled And Enabled)), System.Drawing.Color.FromArgb(0, 0, 0, 0), System.Drawing.Color.Blue, True)
             ElseIf (TypeOf Me._node Is ProjectTree.NodeClass.BlastTreeNode) Then
                 ' Assumes every BlastTreeNode is also IColorizable, or the cast throws; its glyph
                 ' is drawn even when it is disabled.
-                testCell = New ColorGlyphAndActiveCell(Me, Me._node.Text, Me._defaults.getIcon(Me._node.Status, (Me._node.Enabled And Enabled)), CType(Me._node, ProjectTree.NodeClass.IColorizable).Color, If(CType(Me._node, ProjectTree.NodeClass.BlastTreeNode).Active, System.Drawing.Color.DarkOrange, System.Drawing.Color.FromArgb(0, 0, 0, 0)), True)
+                rowCell = New ColorGlyphAndActiveCell(Me, Me._node.Text, Me._defaults.getIcon(Me._node.Status, (Me._node.Enabled And Enabled)), CType(Me._node, ProjectTree.NodeClass.IColorizable).Color, If(CType(Me._node, ProjectTree.NodeClass.BlastTreeNode).Active, System.Drawing.Color.DarkOrange, System.Drawing.Color.FromArgb(0, 0, 0, 0)), True)
             ElseIf (TypeOf Me._node Is ProjectTree.NodeClass.IColorizable AndAlso Me._node.Enabled AndAlso Enabled) Then
-                testCell = New ColorGlyphAndActiveCell(Me, Me._node.Text, Me._defaults.getIcon(Me._node.Status, (Me._node.Enabled And Enabled)), CType(Me._node, ProjectTree.NodeClass.IColorizable).Color, System.Drawing.Color.FromArgb(0, 0, 0, 0), (Me._node.Enabled AndAlso Enabled))
+                rowCell = New ColorGlyphAndActiveCell(Me, Me._node.Text, Me._defaults.getIcon(Me._node.Status, (Me._node.Enabled And Enabled)), CType(Me._node, ProjectTree.NodeClass.IColorizable).Color, System.Drawing.Color.FromArgb(0, 0, 0, 0), (Me._node.Enabled AndAlso Enabled))
             ElseIf (TypeOf Me._node Is ProjectTree.NodeClass.ISecondaryMeshDisplay AndAlso Me._node.Enabled AndAlso Enabled) Then
-                Dim samInterface As ProjectTree.NodeClass.ISecondaryMeshDisplay = CType(Me._node, ProjectTree.NodeClass.ISecondaryMeshDisplay)
-                If (samInterface.NothingToDisplay) Then
-                    testCell = New DevComponents.AdvTree.Cell(Me._node.Text)
-                    testCell.Images.Image = Me._defaults.getIcon(Me._node.Status, (Me._node.Enabled And Enabled))
+                Dim secondaryMeshNode As ProjectTree.NodeClass.ISecondaryMeshDisplay = CType(Me._node, ProjectTree.NodeClass.ISecondaryMeshDisplay)
+                If (secondaryMeshNode.NothingToDisplay) Then
+                    rowCell = New DevComponents.AdvTree.Cell(Me._node.Text)
+                    rowCell.Images.Image = Me._defaults.getIcon(Me._node.Status, (Me._node.Enabled And Enabled))
                 Else
-                    testCell = New ColorGlyphAndActiveCell(Me, Me._node.Text, Me._defaults.getIcon(Me._node.Status, (Me._node.Enabled And Enabled)), samInterface.Color, System.Drawing.Color.FromArgb(0, 0, 0, 0), True)
+                    rowCell = New ColorGlyphAndActiveCell(Me, Me._node.Text, Me._defaults.getIcon(Me._node.Status, (Me._node.Enabled And Enabled)), secondaryMeshNode.Color, System.Drawing.Color.FromArgb(0, 0, 0, 0), True)
                 End If
             ElseIf (TypeOf Me._node Is ProjectTree.NodeClass.IContainsAnalyzerOptions) Then
                 Dim analyzerNode As ProjectTree.NodeClass.IContainsAnalyzerOptions = CType(Me._node, ProjectTree.NodeClass.IContainsAnalyzerOptions)
                 ' The analyzer flag greys only the icon; the text colour below ignores it.
-                testCell = New ColorGlyphAndActiveCell(Me, Me.ProjectNode.Text, Me._defaults.getIcon(Me._node.Status, (analyzerNode.EnableAnalyzer And Me._node.Enabled And Enabled)), System.Drawing.Color.FromArgb(0, 0, 0, 0), System.Drawing.Color.FromArgb(0, 0, 0, 0), True)
+                rowCell = New ColorGlyphAndActiveCell(Me, Me.ProjectNode.Text, Me._defaults.getIcon(Me._node.Status, (analyzerNode.EnableAnalyzer And Me._node.Enabled And Enabled)), System.Drawing.Color.FromArgb(0, 0, 0, 0), System.Drawing.Color.FromArgb(0, 0, 0, 0), True)
             Else
-                testCell = New DevComponents.AdvTree.Cell(Me._node.Text)
-                testCell.Images.Image = Me._defaults.getIcon(Me._node.Status, (Me._node.Enabled And Enabled))
+                rowCell = New DevComponents.AdvTree.Cell(Me._node.Text)
+                rowCell.Images.Image = Me._defaults.getIcon(Me._node.Status, (Me._node.Enabled And Enabled))
             End If
 
             If (Me._node.Status = ProjectTree.NodeClass.AbstractProjectTreeNode.StatusTypes.WarningStatus) Then
@@ -75,7 +75,7 @@ Namespace ProjectTree
 
             ' Clear before Add so repeated calls leave exactly one cell.
             Cells.Clear()
-            Cells.Add(testCell)
+            Cells.Add(rowCell)
             Style.MaximumHeight = Me._defaults.Height
 
             ' The indent follows the node type alone, so a colourable row given a plain cell still
