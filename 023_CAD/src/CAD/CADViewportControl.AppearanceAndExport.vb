@@ -323,13 +323,13 @@ Partial Public Class CADViewportControl
         ' Option Compare Text makes this comparison case-insensitive, so ".obj", ".OBJ" and ".Obj"
         ' all match. Any extension other than OBJ or STL returns without writing a file.
         If ext = ".Obj" Then
-            Dim wr As New WriteParamsWithMaterials(Me.CADViewport, export_selected_meshes, False)
-            Dim wrk As New WriteOBJ(wr, file_name)
-            wrk.DoWork()
+            Dim writeParams As New WriteParamsWithMaterials(Me.CADViewport, export_selected_meshes, False)
+            Dim writer As New WriteOBJ(writeParams, file_name)
+            writer.DoWork()
         ElseIf ext = ".stl" Then
-            Dim wr As New WriteParamsWithMaterials(Me.CADViewport, export_selected_meshes, False)
-            Dim wrk As New WriteSTL(wr, file_name, False)
-            wrk.DoWork()
+            Dim writeParams As New WriteParamsWithMaterials(Me.CADViewport, export_selected_meshes, False)
+            Dim writer As New WriteSTL(writeParams, file_name, False)
+            writer.DoWork()
         End If
     End Sub
 
