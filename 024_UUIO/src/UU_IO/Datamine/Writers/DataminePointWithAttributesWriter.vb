@@ -138,7 +138,7 @@ Public Class DataminePointWithAttributesWriter
 			For Each file_header As String In mHeaderIndex
 
 				' Every header key must exist in each point's dictionary, or the indexer throws.
-				Dim difficultyAsUnicode = mPoints.Current.Item2(file_header).UnicodeToASCII
+				Dim valueAsAscii = mPoints.Current.Item2(file_header).UnicodeToASCII
 				Dim num_fields As Double = Math.Ceiling(mHeader(file_header) / 4)
 
 				Dim field_index As Integer = 0
@@ -146,7 +146,7 @@ Public Class DataminePointWithAttributesWriter
 				Dim ch As Char
 
 				Dim _char As New List(Of Char)
-				Dim str As String = difficultyAsUnicode
+				Dim str As String = valueAsAscii
 				Dim i As Integer = 0
 				Do While i < str.Length AndAlso field_index < num_fields
 
