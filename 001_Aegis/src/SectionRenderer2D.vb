@@ -292,10 +292,10 @@ Public Class SectionRenderer2D
         End If
 
         Dim points2d As PointF() = New PointF(points3d.Count - 1) {}
-        Dim num As Integer = points3d.Count - 1
-        For num2 As Integer = 0 To num
-            Dim result As Point3 = points3d(num2).transform(_transform)
-            points2d(num2) = New PointF(result.x, result.z)
+        Dim lastIndex As Integer = points3d.Count - 1
+        For i As Integer = 0 To lastIndex
+            Dim result As Point3 = points3d(i).transform(_transform)
+            points2d(i) = New PointF(result.x, result.z)
         Next
 
         Return points2d
@@ -416,50 +416,50 @@ Public Class SectionRenderer2D
             Exit Sub
         End If
 
-        Dim num As Double = System.Math.Min(_viewQuad(0).z, _viewQuad(3).z) * ScaleMultipler
-        Dim num2 As Double = System.Math.Abs(_viewQuad(0).z - _viewQuad(3).z) * ScaleMultipler
-        If num2 < 0.0001 Then
+        Dim minElevation As Double = System.Math.Min(_viewQuad(0).z, _viewQuad(3).z) * ScaleMultipler
+        Dim span As Double = System.Math.Abs(_viewQuad(0).z - _viewQuad(3).z) * ScaleMultipler
+        If span < 0.0001 Then
             Exit Sub
         End If
 
         ' Tick spacing comes from the visible span. For a span of 250, Log10 gives 2.398; minus
         ' 0.25 and floored that is 2, so minor ticks fall every 10 and major ticks every 100. The
         ' 0.25 shift moves spans below about 178 down a decade.
-        Dim num3 As Double = System.Math.Floor(System.Math.Log10(num2) - 0.25)
-        Dim num4 As Double = System.Math.Pow(10.0, num3 - 1.0)
-        Dim num5 As Double = System.Math.Pow(10.0, num3)
+        Dim decade As Double = System.Math.Floor(System.Math.Log10(span) - 0.25)
+        Dim minorStep As Double = System.Math.Pow(10.0, decade - 1.0)
+        Dim majorStep As Double = System.Math.Pow(10.0, decade)
         ' The number of decimals in a label is the negative decade, never below 0. For a span of
         ' 0.5 the decade is -1, so labels get one decimal.
-        Dim num6 As Integer = System.Math.Max(0, CInt(-num3))
+        Dim decimals As Integer = System.Math.Max(0, CInt(-decade))
         ' This keeps the minor tick count at 40 or fewer. For a span of 500 the minor step starts
         ' at 10 (50 ticks) and is doubled to 20.
-        If num2 / num4 > 40.0 Then
-            num4 *= 2.0
+        If span / minorStep > 40.0 Then
+            minorStep *= 2.0
         End If
 
         ' The first tick is the smallest multiple of the minor step that is not below the visible
         ' minimum.
-        Dim num7 As Double = System.Math.Ceiling(num / num4) * num4
-        If num4 < 0.000001 Then
+        Dim firstTick As Double = System.Math.Ceiling(minElevation / minorStep) * minorStep
+        If minorStep < 0.000001 Then
             Exit Sub
         End If
 
         Using scaleBrush As New SolidBrush(ScaleColor)
             Using scalePen As New Pen(scaleBrush)
-                For num8 As Double = num7 To num + num2 Step num4
+                For tickValue As Double = firstTick To minElevation + span Step minorStep
                     ' A tick is major when its value is within 1e-5 of a multiple of the major
                     ' step. The tolerance absorbs the drift that builds up from the repeated
                     ' Double addition in the loop. Major ticks are 10 px long and labelled; minor
                     ' ticks are 5 px long and unlabelled.
-                    Dim flag2 As Boolean = System.Math.Abs(num8 / num5 - System.Math.Round(num8 / num5)) < 0.00001
-                    Dim s As String = System.Math.Round(num8, num6).ToString()
-                    Dim num11 As SizeF = g.MeasureString(s, Me.Font)
+                    Dim isMajor As Boolean = System.Math.Abs(tickValue / majorStep - System.Math.Round(tickValue / majorStep)) < 0.00001
+                    Dim s As String = System.Math.Round(tickValue, decimals).ToString()
+                    Dim labelSize As SizeF = g.MeasureString(s, Me.Font)
                     ' The lowest elevation maps to the bottom of the bounds and the highest to the
-                    ' top. With num = 100 and num2 = 50, the value 125 lands halfway up.
-                    Dim y As Single = Me._bounds.Y + CSng(Me._bounds.Height * (1.0 - (num8 - num) / num2))
-                    g.DrawSafeLine(scalePen, Me._bounds.X, y, Me._bounds.X + (If(flag2, 10, 5)), y)
-                    If flag2 Then
-                        g.DrawString(s, Me.Font, scaleBrush, Me._bounds.X + 10, y - num11.Height / 2.0F)
+                    ' top. With minElevation = 100 and span = 50, the value 125 lands halfway up.
+                    Dim y As Single = Me._bounds.Y + CSng(Me._bounds.Height * (1.0 - (tickValue - minElevation) / span))
+                    g.DrawSafeLine(scalePen, Me._bounds.X, y, Me._bounds.X + (If(isMajor, 10, 5)), y)
+                    If isMajor Then
+                        g.DrawString(s, Me.Font, scaleBrush, Me._bounds.X + 10, y - labelSize.Height / 2.0F)
                     End If
                 Next
             End Using
@@ -531,28 +531,28 @@ Public Class SectionRenderer2D
             ' The same decade rule as the scale bar is used, based on the smaller side. Log10 of 0
             ' gives negative infinity, which falls back to a decade of 1, that is steps of 1 and
             ' 10.
-            Dim num As Double = System.Math.Floor(System.Math.Log10(System.Math.Min(width, height)) - 0.25)
-            If Double.IsInfinity(num) Then
-                num = 1.0
+            Dim decade As Double = System.Math.Floor(System.Math.Log10(System.Math.Min(width, height)) - 0.25)
+            If Double.IsInfinity(decade) Then
+                decade = 1.0
             End If
 
-            Dim num2 As Double = System.Math.Pow(10.0, num - 1.0)
-            Dim num3 As Double = System.Math.Pow(10.0, num)
+            Dim minorStep As Double = System.Math.Pow(10.0, decade - 1.0)
+            Dim majorStep As Double = System.Math.Pow(10.0, decade)
             ' The doubling test uses the larger side, so the minor line count along it stays at 40
             ' or fewer.
-            If System.Math.Max(width, height) / num2 > 40 Then
-                num2 = num2 * 2
+            If System.Math.Max(width, height) / minorStep > 40 Then
+                minorStep = minorStep * 2
             End If
 
             If grid_display_settings.XAxisDisplaySettings.ShowAxis Then
                 ' With AutomaticStepSize off, StepSize and MajorStep must be greater than zero for
                 ' the loops below to end.
-                Dim num4 As Double = If(grid_display_settings.XAxisDisplaySettings.AutomaticStepSize, num2, grid_display_settings.XAxisDisplaySettings.StepSize * ScaleMultipler)
-                Dim num5 As Double = If(grid_display_settings.XAxisDisplaySettings.AutomaticStepSize, num3, grid_display_settings.XAxisDisplaySettings.MajorStep * ScaleMultipler)
+                Dim xMinorStep As Double = If(grid_display_settings.XAxisDisplaySettings.AutomaticStepSize, minorStep, grid_display_settings.XAxisDisplaySettings.StepSize * ScaleMultipler)
+                Dim xMajorStep As Double = If(grid_display_settings.XAxisDisplaySettings.AutomaticStepSize, majorStep, grid_display_settings.XAxisDisplaySettings.MajorStep * ScaleMultipler)
                 Dim xRounding As New Rounding(Rounding.RoundingOptions.Round, grid_display_settings.XAxisDisplaySettings.LabelRounding)
                 ' This guard checks only the automatic step, even when a custom step is used. Exit
                 ' Sub here also skips the Y axis.
-                If num2 < 0.000001 Then
+                If minorStep < 0.000001 Then
                     Exit Sub
                 End If
 
@@ -564,8 +564,8 @@ Public Class SectionRenderer2D
                     }
                         If width > 0.0001 Then
                             If grid_display_settings.XAxisDisplaySettings.ShowMinorGridLines Then
-                                For num13 As Double = System.Math.Ceiling(X / num4) * num4 To X + width Step num4
-                                    Dim minorLine As PointF() = New PointF() {To2d(New Point3(num13 / ScaleMultipler, Y / ScaleMultipler, 0)), To2d(New Point3(num13 / ScaleMultipler, (Y + height) / ScaleMultipler, 0))}
+                                For xMinor As Double = System.Math.Ceiling(X / xMinorStep) * xMinorStep To X + width Step xMinorStep
+                                    Dim minorLine As PointF() = New PointF() {To2d(New Point3(xMinor / ScaleMultipler, Y / ScaleMultipler, 0)), To2d(New Point3(xMinor / ScaleMultipler, (Y + height) / ScaleMultipler, 0))}
                                     MyBase._matrix.TransformPoints(minorLine)
                                     g.DrawSafeLine(minorPen, minorLine(0), minorLine(1))
                                 Next
@@ -573,13 +573,13 @@ Public Class SectionRenderer2D
 
                             ' Each major line's label is drawn before the line itself, so the line
                             ' paints over the label.
-                            For num8 As Double = System.Math.Ceiling(X / num5) * num5 To X + width Step num5
-                                Dim majorLine As PointF() = New PointF() {To2d(New Point3(num8 / ScaleMultipler, Y / ScaleMultipler, 0)), To2d(New Point3(num8 / ScaleMultipler, (Y + height) / ScaleMultipler, 0))}
+                            For xMajor As Double = System.Math.Ceiling(X / xMajorStep) * xMajorStep To X + width Step xMajorStep
+                                Dim majorLine As PointF() = New PointF() {To2d(New Point3(xMajor / ScaleMultipler, Y / ScaleMultipler, 0)), To2d(New Point3(xMajor / ScaleMultipler, (Y + height) / ScaleMultipler, 0))}
                                 MyBase._matrix.TransformPoints(majorLine)
                                 If grid_display_settings.XAxisDisplaySettings.ShowGridLabels Then
                                     ' NoRounding uses Double.ToString, which follows the current
                                     ' culture.
-                                    Dim str As String = If(grid_display_settings.XAxisDisplaySettings.NoRounding, num8.ToString, xRounding.RoundToString(num8, False, Globalization.CultureInfo.CurrentCulture))
+                                    Dim str As String = If(grid_display_settings.XAxisDisplaySettings.NoRounding, xMajor.ToString, xRounding.RoundToString(xMajor, False, Globalization.CultureInfo.CurrentCulture))
                                     If Not String.IsNullOrEmpty(grid_display_settings.XAxisDisplaySettings.LabelPrefix) Then
                                         str = String.Format("{0}{1}", grid_display_settings.XAxisDisplaySettings.LabelPrefix, str)
                                     End If
@@ -601,8 +601,8 @@ Public Class SectionRenderer2D
             End If
 
             If grid_display_settings.YAxisDisplaySettings.ShowAxis Then
-                Dim num20 As Double = If(grid_display_settings.YAxisDisplaySettings.AutomaticStepSize, num2, grid_display_settings.YAxisDisplaySettings.StepSize * ScaleMultipler)
-                Dim num21 As Double = If(grid_display_settings.YAxisDisplaySettings.AutomaticStepSize, num3, grid_display_settings.YAxisDisplaySettings.MajorStep * ScaleMultipler)
+                Dim yMinorStep As Double = If(grid_display_settings.YAxisDisplaySettings.AutomaticStepSize, minorStep, grid_display_settings.YAxisDisplaySettings.StepSize * ScaleMultipler)
+                Dim yMajorStep As Double = If(grid_display_settings.YAxisDisplaySettings.AutomaticStepSize, majorStep, grid_display_settings.YAxisDisplaySettings.MajorStep * ScaleMultipler)
                 Dim yRounding As New Rounding(Rounding.RoundingOptions.Round, grid_display_settings.YAxisDisplaySettings.LabelRounding)
                 Using minorPen2 As New Pen(grid_display_settings.YAxisDisplaySettings.MinorLineStyle.Color, grid_display_settings.YAxisDisplaySettings.MinorLineStyle.Thickness) With {
                     .DashStyle = grid_display_settings.YAxisDisplaySettings.MinorLineStyle.DashStyle
@@ -612,18 +612,18 @@ Public Class SectionRenderer2D
                     }
                         If height > 0.0001 Then
                             If grid_display_settings.YAxisDisplaySettings.ShowMinorGridLines Then
-                                For num30 As Double = System.Math.Ceiling(Y / num20) * num20 To Y + height Step num20
-                                    Dim minorLine2 As PointF() = New PointF() {To2d(New Point3(X / ScaleMultipler, num30 / ScaleMultipler, 0)), To2d(New Point3((X + width) / ScaleMultipler, num30 / ScaleMultipler, 0))}
+                                For yMinor As Double = System.Math.Ceiling(Y / yMinorStep) * yMinorStep To Y + height Step yMinorStep
+                                    Dim minorLine2 As PointF() = New PointF() {To2d(New Point3(X / ScaleMultipler, yMinor / ScaleMultipler, 0)), To2d(New Point3((X + width) / ScaleMultipler, yMinor / ScaleMultipler, 0))}
                                     MyBase._matrix.TransformPoints(minorLine2)
                                     g.DrawSafeLine(minorPen2, minorLine2(0), minorLine2(1))
                                 Next
                             End If
 
-                            For num25 As Double = System.Math.Ceiling(Y / num21) * num21 To Y + height Step num21
-                                Dim majorLine2 As PointF() = New PointF() {To2d(New Point3(X / ScaleMultipler, num25 / ScaleMultipler, 0)), To2d(New Point3((X + width) / ScaleMultipler, num25 / ScaleMultipler, 0))}
+                            For yMajor As Double = System.Math.Ceiling(Y / yMajorStep) * yMajorStep To Y + height Step yMajorStep
+                                Dim majorLine2 As PointF() = New PointF() {To2d(New Point3(X / ScaleMultipler, yMajor / ScaleMultipler, 0)), To2d(New Point3((X + width) / ScaleMultipler, yMajor / ScaleMultipler, 0))}
                                 MyBase._matrix.TransformPoints(majorLine2)
                                 If grid_display_settings.YAxisDisplaySettings.ShowGridLabels Then
-                                    Dim str As String = If(grid_display_settings.YAxisDisplaySettings.NoRounding, num25.ToString, yRounding.RoundToString(num25, False, Globalization.CultureInfo.CurrentCulture))
+                                    Dim str As String = If(grid_display_settings.YAxisDisplaySettings.NoRounding, yMajor.ToString, yRounding.RoundToString(yMajor, False, Globalization.CultureInfo.CurrentCulture))
                                     If Not String.IsNullOrEmpty(grid_display_settings.YAxisDisplaySettings.LabelPrefix) Then
                                         str = String.Format("{0}{1}", grid_display_settings.YAxisDisplaySettings.LabelPrefix, str)
                                     End If
