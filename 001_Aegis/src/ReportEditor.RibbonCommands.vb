@@ -183,14 +183,14 @@ Partial Public Class ReportEditor
     ''' Handles a page change by refreshing the property grid and every action group. It also marks
     ''' the editor as loaded and enables saving.
     ''' </summary>
-    Private Sub page_changed(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub page_changed(ByVal sender As Object, ByVal e As EventArgs)
 
         Dim item As IReportItem
 
         Log.Debug("Report page changed.")
-        Log.Debug("Page change source: {0}", a)
+        Log.Debug("Page change source: {0}", sender)
 
-        item = TryCast(a, IReportItem)
+        item = TryCast(sender, IReportItem)
         If item IsNot Nothing Then
             Log.Debug("Setting report item selected in property grid. {0}", item.ToString)
         End If
@@ -246,7 +246,7 @@ Partial Public Class ReportEditor
     End Sub
 
 
-    Private Sub client_panel_scroll(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub client_panel_scroll(ByVal sender As Object, ByVal e As EventArgs)
 
         ' Adds a 20-pixel margin around the page editor, so an 800 x 1100 editor gives a scroll
         ' area of 820 x 1120.
@@ -255,38 +255,38 @@ Partial Public Class ReportEditor
 
     End Sub
 
-    Private Sub print_preview(ByVal a As Object, ByVal b As EventArgs) Handles btn_print_preview.Click
+    Private Sub print_preview(ByVal sender As Object, ByVal e As EventArgs) Handles btn_print_preview.Click
         Common.PrintHelper.DisplayPrintPreview(Me.print_document_builder)
     End Sub
 
-    Private Sub print(ByVal a As Object, ByVal b As EventArgs) Handles btn_print.Click
+    Private Sub print(ByVal sender As Object, ByVal e As EventArgs) Handles btn_print.Click
         Common.PrintHelper.DisplayPrintDialog(Me.print_document_builder)
     End Sub
 
-    Private Sub paste_with_offset(ByVal a As Object, ByVal b As EventArgs) Handles btn_clipboard_paste.Click
+    Private Sub paste_with_offset(ByVal sender As Object, ByVal e As EventArgs) Handles btn_clipboard_paste.Click
         report_editor.paste(False)
     End Sub
 
-    Private Sub paste_multiple(ByVal a As Object, ByVal b As EventArgs) Handles btn_clipboard_paste_multiple.Click
+    Private Sub paste_multiple(ByVal sender As Object, ByVal e As EventArgs) Handles btn_clipboard_paste_multiple.Click
         report_editor.pasteMultiple(Me)
     End Sub
 
-    Private Sub copy(ByVal a As Object, ByVal b As EventArgs) Handles btn_clipboard_copy.Click
+    Private Sub copy(ByVal sender As Object, ByVal e As EventArgs) Handles btn_clipboard_copy.Click
         report_editor.copy()
     End Sub
 
-    Private Sub cut(ByVal a As Object, ByVal b As EventArgs) Handles btn_clipboard_cut.Click
+    Private Sub cut(ByVal sender As Object, ByVal e As EventArgs) Handles btn_clipboard_cut.Click
 
 
         report_editor.cut()
 
     End Sub
 
-    Private Sub delete_item(ByVal a As Object, ByVal b As EventArgs) Handles btn_items_delete.Click
+    Private Sub delete_item(ByVal sender As Object, ByVal e As EventArgs) Handles btn_items_delete.Click
         report_editor.DeleteSelection()
     End Sub
 
-    Private Sub delete_report_page(ByVal a As Object, ByVal b As EventArgs) Handles btn_page_delete.Click
+    Private Sub delete_report_page(ByVal sender As Object, ByVal e As EventArgs) Handles btn_page_delete.Click
 
         Dim page As ReportPage
         Dim index As Integer
@@ -328,7 +328,7 @@ Partial Public Class ReportEditor
     ''' Moves the selected page one place earlier in the report. The page selection itself is not
     ''' changed here. The first page stays put.
     ''' </summary>
-    Private Sub select_previous(ByVal a As Object, ByVal b As EventArgs) Handles btn_page_up.Click
+    Private Sub select_previous(ByVal sender As Object, ByVal e As EventArgs) Handles btn_page_up.Click
 
         Dim idx As Integer
 
@@ -347,7 +347,7 @@ Partial Public Class ReportEditor
     ''' <summary>
     ''' Moves the selected page one place later. The last page stays put.
     ''' </summary>
-    Private Sub select_next(ByVal a As Object, ByVal b As EventArgs) Handles btn_page_down.Click
+    Private Sub select_next(ByVal sender As Object, ByVal e As EventArgs) Handles btn_page_down.Click
 
 
         Dim idx As Integer
@@ -364,7 +364,7 @@ Partial Public Class ReportEditor
 
     End Sub
 
-    Private Sub showExpressionEditor(ByVal a As Object, ByVal b As EventArgs) Handles btn_hole_expansion_expression.Click
+    Private Sub showExpressionEditor(ByVal sender As Object, ByVal e As EventArgs) Handles btn_hole_expansion_expression.Click
 
         Dim d As ExpansionExpressionBuilder
         Dim p As HoleTableItem
@@ -390,7 +390,7 @@ Partial Public Class ReportEditor
 
     End Sub
 
-    Private Sub report_page_zoom_changed(ByVal a As Object, ByVal b As EventArgs) Handles slider_page_zoom.ValueChanged
+    Private Sub report_page_zoom_changed(ByVal sender As Object, ByVal e As EventArgs) Handles slider_page_zoom.ValueChanged
 
         Dim v As Integer
 
@@ -407,43 +407,43 @@ Partial Public Class ReportEditor
 
     End Sub
 
-    Private Sub report_portrait(ByVal a As Object, ByVal b As EventArgs) Handles btn_print_orientation_portrait.Click
+    Private Sub report_portrait(ByVal sender As Object, ByVal e As EventArgs) Handles btn_print_orientation_portrait.Click
 
         printer.Landscape = False
 
     End Sub
 
-    Private Sub report_landscape(ByVal a As Object, ByVal b As EventArgs) Handles btn_print_orientation_landscape.Click
+    Private Sub report_landscape(ByVal sender As Object, ByVal e As EventArgs) Handles btn_print_orientation_landscape.Click
         printer.Landscape = True
     End Sub
 
-    Private Sub bring_selection_to_front(ByVal a As Object, ByVal b As EventArgs) Handles mi_arrange_to_front.Click
+    Private Sub bring_selection_to_front(ByVal sender As Object, ByVal e As EventArgs) Handles mi_arrange_to_front.Click
         report_editor.BringSelectionToFront()
     End Sub
 
-    Private Sub send_selection_to_back(ByVal a As Object, ByVal b As EventArgs) Handles mi_arrange_to_back.Click
+    Private Sub send_selection_to_back(ByVal sender As Object, ByVal e As EventArgs) Handles mi_arrange_to_back.Click
         report_editor.SendSelectionToBack()
     End Sub
 
-    Private Sub bring_selection_forward(ByVal a As Object, ByVal b As EventArgs) Handles mi_arrange_forward.Click
+    Private Sub bring_selection_forward(ByVal sender As Object, ByVal e As EventArgs) Handles mi_arrange_forward.Click
         report_editor.bringSelectionForward()
     End Sub
 
-    Private Sub bring_selection_backward(ByVal a As Object, ByVal b As EventArgs) Handles mi_arrange_backward.Click
+    Private Sub bring_selection_backward(ByVal sender As Object, ByVal e As EventArgs) Handles mi_arrange_backward.Click
         report_editor.SendSelectionBackward()
     End Sub
 
-    Private Sub select_previous_report_page(ByVal a As Object, ByVal b As EventArgs) Handles btn_preivous_page.Click
+    Private Sub select_previous_report_page(ByVal sender As Object, ByVal e As EventArgs) Handles btn_preivous_page.Click
         ' Bounds are not checked here. sync_printer_controls disables the buttons at the ends of
         ' the range.
         printer.TemplateIndex -= 1
     End Sub
 
-    Private Sub select_next_report_page(ByVal a As Object, ByVal b As EventArgs) Handles btn_next_page.Click
+    Private Sub select_next_report_page(ByVal sender As Object, ByVal e As EventArgs) Handles btn_next_page.Click
         printer.TemplateIndex += 1
     End Sub
 
-    Private Sub showSettings(ByVal a As Object, ByVal b As EventArgs) Handles btn_settings.Click
+    Private Sub showSettings(ByVal sender As Object, ByVal e As EventArgs) Handles btn_settings.Click
 
         Dim rsf As ReportSettingsForm = New ReportSettingsForm(Me._global, Me.printer.Report.ReportSettings)
 
@@ -455,7 +455,7 @@ Partial Public Class ReportEditor
     ''' Inserts a new page directly after the selected page. In an empty report the page is simply
     ''' added.
     ''' </summary>
-    Private Sub add_page(ByVal a As Object, ByVal b As EventArgs) Handles btn_page_add.Click
+    Private Sub add_page(ByVal sender As Object, ByVal e As EventArgs) Handles btn_page_add.Click
 
         Dim p As ReportPage
         Dim index As Integer
@@ -552,15 +552,15 @@ Partial Public Class ReportEditor
 
 #Region " Item Insertion Actions "
 
-    Private Sub insert_image(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub insert_image(ByVal sender As Object, ByVal e As EventArgs)
         Me.report_editor.InsertionType = GetType(ImageReportItem)
     End Sub
 
-    Private Sub insert_text_area(ByVal a As Object, ByVal b As EventArgs) Handles mi_item_text.Click
+    Private Sub insert_text_area(ByVal sender As Object, ByVal e As EventArgs) Handles mi_item_text.Click
         Me.report_editor.InsertionType = GetType(TextItem)
     End Sub
 
-    Private Sub insert_picture_text(ByVal a As Object, ByVal b As EventArgs) Handles mi_item_image.Click
+    Private Sub insert_picture_text(ByVal sender As Object, ByVal e As EventArgs) Handles mi_item_image.Click
         Me.report_editor.InsertionType = GetType(ImageReportItem)
     End Sub
 

@@ -45,8 +45,8 @@ Public Class ReportLoadingErrorForm
 
     End Sub
 
-    Private Sub grid_exceptions_RowDoubleClick(sender As Object, b As GridRowDoubleClickEventArgs) Handles grid_exceptions.RowDoubleClick
-        Me.OpenFileLocation(b.GridRow)
+    Private Sub grid_exceptions_RowDoubleClick(sender As Object, e As GridRowDoubleClickEventArgs) Handles grid_exceptions.RowDoubleClick
+        Me.OpenFileLocation(e.GridRow)
 
     End Sub
     Private Class vm

@@ -52,7 +52,7 @@ Public Class RingProperties3
     End Sub
 
 
-    Private Sub OnFormClosing(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub OnFormClosing(ByVal sender As Object, ByVal e As EventArgs)
 
         ' Any close but OK, including Cancel or the close box, puts the ring's Id back to the
         ' stored analysis value.
@@ -67,7 +67,7 @@ Public Class RingProperties3
     End Sub
 
 
-    Private Sub RingProperties_HelpButtonClicked(ByVal a As Object, ByVal b As CancelEventArgs)
+    Private Sub RingProperties_HelpButtonClicked(ByVal sender As Object, ByVal e As CancelEventArgs)
         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_RING_PROPERTIES_WINDOW)
     End Sub
 End Class

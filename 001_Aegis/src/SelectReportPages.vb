@@ -27,7 +27,7 @@ Public Class SelectReportPages
     End Sub
 
 
-    Private Sub Me_FormClosing(a As Object, b As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Me_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
         If Me.DialogResult = DialogResult.OK Then
 
@@ -53,12 +53,12 @@ Public Class SelectReportPages
 
     End Sub
 
-    Private Sub OK_Button_Click(ByVal a As Object, ByVal b As System.EventArgs) Handles OKButton.Click
+    Private Sub OK_Button_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OKButton.Click
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
 
-    Private Sub Cancel_Button_Click(ByVal a As Object, ByVal b As System.EventArgs) Handles Cancel_Button.Click
+    Private Sub Cancel_Button_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
@@ -138,7 +138,7 @@ Public Class SelectReportPages
         End If
     End Sub
 
-    Private Sub Help__help_button_clicked(a As Object, b As CancelEventArgs) Handles MyBase.HelpButtonClicked
+    Private Sub Help__help_button_clicked(sender As Object, e As CancelEventArgs) Handles MyBase.HelpButtonClicked
 
         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_SELECT_REPORT_PAGES_WINDOW)
 

@@ -317,7 +317,7 @@ Partial Public Class SlotEditor
         End Set
     End Property
 
-    Private Sub _ctxHoleDiaChanged(ByVal a As Object, ByVal b As System.EventArgs)
+    Private Sub _ctxHoleDiaChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If Not Double.IsNaN(Me._addedRadii) Then
             Me._slotRenderer.GhostPreviewHoles.Clear()
             For Each h As SlotPatternHole In Me._slotRenderer.SelectedHoles
@@ -702,7 +702,7 @@ Partial Public Class SlotEditor
     ''' <param name="a"></param>
     ''' <param name="b"></param>
     ''' <remarks></remarks>
-    Private Sub _ctxUnloadedDiaChanged(a As Object, b As EventArgs)
+    Private Sub _ctxUnloadedDiaChanged(sender As Object, e As EventArgs)
         Dim result As Double = Double.NaN
         Me._addedRadii = Double.NaN
         Dim resultText As String = Me._defCtxDiameterSelector.Text
@@ -731,7 +731,7 @@ Partial Public Class SlotEditor
         Me._defCtxAddHoleDiameter.Enabled = Not Double.IsNaN(Me._addedRadii)
     End Sub
 
-    Private Sub _ctxHoleDiaIdxChanged(a As Object, b As EventArgs)
+    Private Sub _ctxHoleDiaIdxChanged(sender As Object, e As EventArgs)
         Dim lab As DevComponents.DotNetBar.LabelItem
         If Me._defCtxDiameterSelector.SelectedIndex > -1 Then
             lab = CType(Me._defCtxDiameterSelector.Items(Me._defCtxDiameterSelector.SelectedIndex), DevComponents.DotNetBar.LabelItem)

@@ -160,7 +160,7 @@ Public Class SlotParametersControl2
     ''' Not wired by Handles; it must be attached by whoever owns the combobox loading. Entries with
     ''' an empty display name are skipped and the rest are sorted by ID.
     ''' </summary>
-    Private Sub UI_ComboboxesFinishedLoading(a As Object, b As EventArgs)
+    Private Sub UI_ComboboxesFinishedLoading(sender As Object, e As EventArgs)
         If Me.explosiveProvider IsNot Nothing Then
             ' Clearing the source first keeps the combo from rebinding with stale member names
             ' while they are reset.
@@ -182,7 +182,7 @@ Public Class SlotParametersControl2
     End Sub
 
     Private _dataBindingRunning As Boolean
-    Private Sub UI_FinishedExplosiveSelection(a As Object, b As EventArgs) Handles explosiveSandComboControl.SelectionChangeCommitted
+    Private Sub UI_FinishedExplosiveSelection(sender As Object, e As EventArgs) Handles explosiveSandComboControl.SelectionChangeCommitted
         If Me.explosiveProvider IsNot Nothing Then
             If Me.explosiveSandComboControl.SelectedItem IsNot Nothing Then
                 ' Maps the selected row back by index into the list built during loading, so the

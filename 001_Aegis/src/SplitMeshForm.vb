@@ -84,27 +84,27 @@ Public Class SplitMeshForm
     ''' <summary>
     ''' Neither cancel nor error re-enables OK, so it stays off until a generation completes.
     ''' </summary>
-    Private Sub OnVolumeGenerationStarted(a As Object, b As EventArgs) Handles _controller.VolumeGenerationStarted
+    Private Sub OnVolumeGenerationStarted(sender As Object, e As EventArgs) Handles _controller.VolumeGenerationStarted
         SetGenerationProgressVisible(True)
         okButton.Enabled = False
     End Sub
 
-    Private Sub OnProcessProgressUpdated(a As Object, b As AbstractVolumeGenerationController.ProgressUpdatedEventargs) Handles _controller.ProgressUpdated
+    Private Sub OnProcessProgressUpdated(sender As Object, b As AbstractVolumeGenerationController.ProgressUpdatedEventargs) Handles _controller.ProgressUpdated
         ProgressBar1.StatusText = b.Message
         ' Keeps the bar inside 0..100, so 130 shows as 100 and -5 as 0.
         ProgressBar1.Value = UUBase.Common.Math.Ranges.Clamp(Of Integer)(0, 100, b.Percentage)
     End Sub
 
-    Private Sub OnGenerationCanceled(a As Object, b As EventArgs) Handles _controller.ProcessCanceled
+    Private Sub OnGenerationCanceled(sender As Object, e As EventArgs) Handles _controller.ProcessCanceled
         SetGenerationProgressVisible(False)
     End Sub
 
-    Private Sub OnGenerationError(a As Object, b As AbstractVolumeGenerationController.ProcessErrorEventargs) Handles _controller.ProcessErrorOccurred
+    Private Sub OnGenerationError(sender As Object, b As AbstractVolumeGenerationController.ProcessErrorEventargs) Handles _controller.ProcessErrorOccurred
         SetGenerationProgressVisible(False)
         MessageBox.Show(Me, b.Message, My.Resources.UI_Strings.str_Aegis_Exception_Occurred)
     End Sub
 
-    Private Sub OnCancelGenerationClicked(a As Object, b As EventArgs) Handles btn_cancel_gen.Click
+    Private Sub OnCancelGenerationClicked(sender As Object, e As EventArgs) Handles btn_cancel_gen.Click
         _controller.SplitMeshController.CancelMeshGeneration()
     End Sub
 
@@ -127,11 +127,11 @@ Public Class SplitMeshForm
         End If
     End Sub
 
-    Private Sub OnCancelClicked(a As Object, b As EventArgs) Handles btnCancel.Click
+    Private Sub OnCancelClicked(sender As Object, e As EventArgs) Handles btnCancel.Click
         Me.Close()
     End Sub
 
-    Private Sub OnApplyClicked(a As Object, b As EventArgs) Handles okButton.Click
+    Private Sub OnApplyClicked(sender As Object, e As EventArgs) Handles okButton.Click
         ' A blank name makes the user enter one, with a default built from the source mesh Id.
         If String.IsNullOrWhiteSpace(_controller.GroupName) Then
             Dim newGroupName = calmeZo.UI.Controls.Dialogs.DialogFactory.InputBox(My.Resources.UI_Strings.str_GroupName_, My.Resources.UI_Strings.str_ExportWireframesToProject, String.Format(My.Resources.UI_Strings.str_Split_Meshes, _controller.SplitMeshController.MeshToSplit.Id), True)

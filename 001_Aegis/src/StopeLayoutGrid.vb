@@ -404,34 +404,34 @@ Public Class StopeLayoutGrid
     ''' <summary>
     ''' The context-menu copy uses tab separators, the same as the Excel button.
     ''' </summary>
-    Private Sub CopyToClipboard(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub CopyToClipboard(ByVal sender As Object, ByVal e As EventArgs)
         SuperGridControl1.PrimaryGrid.CopyCellsToClipboard(vbTab)
     End Sub
-    Private Sub MergeRings(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub MergeRings(ByVal sender As Object, ByVal e As EventArgs)
         Controller.Merge(GetSelectedRings)
     End Sub
 
-    Private Sub DeleteRing(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub DeleteRing(ByVal sender As Object, ByVal e As EventArgs)
         Controller.Delete(GetSelectedRings)
     End Sub
-    Private Sub AddRingBefore(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub AddRingBefore(ByVal sender As Object, ByVal e As EventArgs)
         Controller.AddRingBefore(GetSelectedRing)
     End Sub
 
-    Private Sub AddRingAfter(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub AddRingAfter(ByVal sender As Object, ByVal e As EventArgs)
         Controller.AddRingAfter(GetSelectedRing)
     End Sub
 
-    Private Sub EditDump(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub EditDump(ByVal sender As Object, ByVal e As EventArgs)
         Controller.EditDump(GetSelectedRings)
     End Sub
-    Private Sub EditAzimuth(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub EditAzimuth(ByVal sender As Object, ByVal e As EventArgs)
         Controller.EditAzimuth(GetSelectedRings)
     End Sub
-    Private Sub EditPreviousBurden(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub EditPreviousBurden(ByVal sender As Object, ByVal e As EventArgs)
         Controller.EditPreviousBurden(GetSelectedRings)
     End Sub
-    Private Sub EditNextBurden(ByVal a As Object, ByVal b As EventArgs)
+    Private Sub EditNextBurden(ByVal sender As Object, ByVal e As EventArgs)
         Controller.EditNextBurden(GetSelectedRings)
     End Sub
 
@@ -465,8 +465,8 @@ Public Class StopeLayoutGrid
         BindProperties()
     End Sub
 
-    Private Sub Controller_PropertyChanged(a As Object, b As PropertyChangedEventArgs)
-        Select Case b.PropertyName
+    Private Sub Controller_PropertyChanged(sender As Object, e As PropertyChangedEventArgs)
+        Select Case e.PropertyName
             ' The controller replaces the Rows collection instead of changing it in place, so the
             ' grid has to be pointed at the new one.
             Case NameOf(Controller.Rows)
@@ -477,8 +477,8 @@ Public Class StopeLayoutGrid
     ''' Only a change of the drill's dump convention affects this grid. Other drill properties are
     ''' ignored.
     ''' </summary>
-    Private Sub InteractionObject_DrillPropertyChanged(a As Object, b As ComponentModel.PropertyChangedEventArgs)
-        Select Case (b.PropertyName)
+    Private Sub InteractionObject_DrillPropertyChanged(sender As Object, e As ComponentModel.PropertyChangedEventArgs)
+        Select Case (e.PropertyName)
             Case NameOf(UUBase.Common.Core.DrillRig.DumpAngularConvention)
                 UpdateDumpAngleSettings()
         End Select
@@ -553,7 +553,7 @@ Public Class StopeLayoutGrid
         End If
     End Sub
 
-    Private Sub ShowStopeLayoutHelp(a As Object, b As EventArgs) Handles btn_help.Click
+    Private Sub ShowStopeLayoutHelp(sender As Object, e As EventArgs) Handles btn_help.Click
         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_STOPE_LAYOUT_TABLE)
     End Sub
 
@@ -621,7 +621,7 @@ Public Class StopeLayoutGrid
     ''' <summary>
     ''' The CSV copy uses a semicolon separator. The Excel copy uses a tab.
     ''' </summary>
-    Private Sub btn_copy_csv_Click(a As Object, b As EventArgs) Handles btn_copy.CopyCSVClick
+    Private Sub btn_copy_csv_Click(sender As Object, e As EventArgs) Handles btn_copy.CopyCSVClick
         Dim copy As String = SuperGridControl1.PrimaryGrid.CopyCellsToString(True, separator:=";"c)
         My.Computer.Clipboard.SetText(copy)
     End Sub
@@ -629,7 +629,7 @@ Public Class StopeLayoutGrid
     ''' <summary>
     ''' A plain click on the copy button takes the Excel (tab) path.
     ''' </summary>
-    Private Sub btn_copy_excel_Click(a As Object, b As EventArgs) Handles btn_copy.CopyExcelClick, btn_copy.Click
+    Private Sub btn_copy_excel_Click(sender As Object, e As EventArgs) Handles btn_copy.CopyExcelClick, btn_copy.Click
         Dim copy As String = SuperGridControl1.PrimaryGrid.CopyCellsToString(True, vbTab)
         My.Computer.Clipboard.SetText(copy)
     End Sub

@@ -226,9 +226,9 @@ Public Class StopeLayoutGrid_BindingRow : Implements ComponentModel.INotifyPrope
 
 #Region "Handlers"
 
-  Private Sub OnRingChanged(a As Object, b As System.ComponentModel.PropertyChangedEventArgs)
+  Private Sub OnRingChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
 
-    If b.PropertyName = NameOf(UUBase.Common.Core.Ring.Id) Then
+    If e.PropertyName = NameOf(UUBase.Common.Core.Ring.Id) Then
       ' The displayed name follows the entity's Id even though the event comes from its Ring. With
       ' no entity, the name becomes empty.
       Me.UpdateNameValue(If(Me.AssociatedRingEntity Is Nothing, String.Empty, Me.AssociatedRingEntity.Id))
@@ -236,9 +236,9 @@ Public Class StopeLayoutGrid_BindingRow : Implements ComponentModel.INotifyPrope
 
   End Sub
 
-  Private Sub OnRingEntityChanged(a As Object, b As System.ComponentModel.PropertyChangedEventArgs)
+  Private Sub OnRingEntityChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
 
-    If String.Equals(b.PropertyName, NameOf(RingEntity.Ring)) Then
+    If String.Equals(e.PropertyName, NameOf(RingEntity.Ring)) Then
       ' Detach from the old ring before attaching to the new one. Otherwise a replaced ring would
       ' keep renaming this row, and an unchanged ring would get a second handler.
       If Not Me._ringdot_ring Is Nothing Then RemoveHandler Me._ringdot_ring.PropertyChanged, AddressOf Me.OnRingChanged

@@ -721,7 +721,7 @@ Public Class SurveyedHolesManualImportGrid
     ''' <summary>
     ''' CSV copy uses a semicolon separator.
     ''' </summary>
-    Private Sub Handle_CopyCSVToClipboard(ByVal a As Object, e As EventArgs) Handles btn_copy.CopyCSVClick
+    Private Sub Handle_CopyCSVToClipboard(ByVal sender As Object, e As EventArgs) Handles btn_copy.CopyCSVClick
         Dim _pasteableText = CopyCellsToString(Me.AwesomeSupergrid1.PrimaryGrid, True, ";"c)
         My.Computer.Clipboard.SetText(_pasteableText)
     End Sub
@@ -729,7 +729,7 @@ Public Class SurveyedHolesManualImportGrid
     ''' <summary>
     ''' A plain click on the copy button uses the same tab-separated format as the Excel option.
     ''' </summary>
-    Private Sub Handle_CopyExcelToClipboard(ByVal a As Object, e As EventArgs) Handles btn_copy.CopyExcelClick, btn_copy.Click
+    Private Sub Handle_CopyExcelToClipboard(ByVal sender As Object, e As EventArgs) Handles btn_copy.CopyExcelClick, btn_copy.Click
         Dim _pasteableText = CopyCellsToString(Me.AwesomeSupergrid1.PrimaryGrid, True, ControlChars.Tab)
         My.Computer.Clipboard.SetText(_pasteableText)
     End Sub
@@ -737,12 +737,12 @@ Public Class SurveyedHolesManualImportGrid
     ''' <summary>
     ''' The controller changes its digit count first; the grid then applies the updated count.
     ''' </summary>
-    Private Sub HandleBtnDecreaseDigitsClick(ByVal a As Object, e As EventArgs) Handles btn_decrease_digits.Click
+    Private Sub HandleBtnDecreaseDigitsClick(ByVal sender As Object, e As EventArgs) Handles btn_decrease_digits.Click
         Controller.DecreaseDecimalDigits()
         ControlExtensions.ChangeNumberOfDecimals(Me, Controller.DisplaySettings.NumDecimalDigits)
     End Sub
 
-    Private Sub HandleBtnIncreaseDigitsClick(ByVal a As Object, e As EventArgs) Handles btn_increase_digits.Click
+    Private Sub HandleBtnIncreaseDigitsClick(ByVal sender As Object, e As EventArgs) Handles btn_increase_digits.Click
         Controller.IncreaseDecimalDigits()
         ControlExtensions.ChangeNumberOfDecimals(Me, Controller.DisplaySettings.NumDecimalDigits)
     End Sub
@@ -751,21 +751,21 @@ Public Class SurveyedHolesManualImportGrid
     ''' The check state comes from the controller binding, so clicking the unit that is already
     ''' selected changes nothing.
     ''' </summary>
-    Private Sub HandleBtnIsMetricClick(ByVal a As Object, e As EventArgs) Handles btn_units_metric.Click
+    Private Sub HandleBtnIsMetricClick(ByVal sender As Object, e As EventArgs) Handles btn_units_metric.Click
         If btn_units_metric.Checked Then
             Return
         End If
         Controller.DisplaySettings.Units = CalteNor.AwesomeGridEnumerations.GridUnits.Metric
     End Sub
 
-    Private Sub HandleBtnIsImperialClick(ByVal a As Object, e As EventArgs) Handles btn_units_imperial.Click
+    Private Sub HandleBtnIsImperialClick(ByVal sender As Object, e As EventArgs) Handles btn_units_imperial.Click
         If btn_units_imperial.Checked Then
             Return
         End If
         Controller.DisplaySettings.Units = CalteNor.AwesomeGridEnumerations.GridUnits.Imperial
     End Sub
 
-    Private Sub HandleBtnIsProjectClick(ByVal a As Object, e As EventArgs) Handles btn_units_project.Click
+    Private Sub HandleBtnIsProjectClick(ByVal sender As Object, e As EventArgs) Handles btn_units_project.Click
         If btn_units_project.Checked Then
             Return
         End If

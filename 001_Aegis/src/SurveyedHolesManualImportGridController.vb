@@ -110,8 +110,8 @@ Public Class SurveyedHolesManualImportGridController
     ''' A Units change re-raises all three isUnits flags, because each depends on it. Comma, decimal
     ''' and unit settings raise ErrorThreshholdUpdated instead. Other names are ignored.
     ''' </summary>
-    Private Sub Display_Units_PropertyChanged(a As Object, b As System.ComponentModel.PropertyChangedEventArgs)
-        Select Case b.PropertyName
+    Private Sub Display_Units_PropertyChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
+        Select Case e.PropertyName
             Case NameOf(DisplaySettings.Units)
                 Me.OnPropertyChanged(NameOf(isUnitsMetric))
                 Me.OnPropertyChanged(NameOf(isUnitsImperial))

@@ -1,7 +1,7 @@
 Partial Public Class TimingSceneSettingsSection
     Inherits AbstractTreeBasedOptionsSection
 
-    Private Sub cbo_how_to_calc_ring_markers_Changed(ByVal a As Object, ByVal b As System.EventArgs)
+    Private Sub cbo_how_to_calc_ring_markers_Changed(ByVal sender As Object, ByVal e As System.EventArgs)
 
         ' The model is updated before the input states, so the Select below reads the value that
         ' was just stored.

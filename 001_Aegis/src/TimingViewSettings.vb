@@ -425,7 +425,7 @@ Public Class TimingViewSettings
     ''' Any change inside HolePositionSettings, such as a mode switch, re-evaluates overlay
     ''' visibility before reporting the change.
     ''' </summary>
-    Private Sub HolePositionSettingsChange(a As Object, b As PropertyChangedEventArgs)
+    Private Sub HolePositionSettingsChange(sender As Object, e As PropertyChangedEventArgs)
         UpdateHolePlanSettings()
         OnPropertyChanged(PI_HOLE_POSITION_SETTINGS)
     End Sub
@@ -463,7 +463,7 @@ Public Class TimingViewSettings
         Return ds
     End Function
 
-    Private Sub HoleDrawingSettingsChange(a As Object, b As PropertyChangedEventArgs)
+    Private Sub HoleDrawingSettingsChange(sender As Object, e As PropertyChangedEventArgs)
         HoleDrawingSettingsChange()
     End Sub
 
@@ -471,7 +471,7 @@ Public Class TimingViewSettings
         OnPropertyChanged("HoleDrawingSettings")
     End Sub
 
-    Private Sub HolesLabelsStyleChange(a As Object, b As PropertyChangedEventArgs)
+    Private Sub HolesLabelsStyleChange(sender As Object, e As PropertyChangedEventArgs)
         HolesLabelsStyleChange()
     End Sub
 

@@ -141,13 +141,13 @@ Public Class VoxelizeMeshForm
     End Sub
 
 
-    Private Sub OnStartClick(a As Object, b As EventArgs)
+    Private Sub OnStartClick(sender As Object, e As EventArgs)
         ' The UI switches first, so the button already acts as Stop while the job runs.
         Me.busyUI(True)
         _voxelizer.VoxelizeMeshUsingBooleanGrid()
     End Sub
 
-    Private Sub OnCancelClick(a As Object, b As EventArgs)
+    Private Sub OnCancelClick(sender As Object, e As EventArgs)
         ' The button stays disabled and shows this text until busyUI(False) restores it.
         btn_start_stop.Text = My.Resources.UI_Strings.str_Canceling
         btn_start_stop.Enabled = False
@@ -157,7 +157,7 @@ Public Class VoxelizeMeshForm
 
     End Sub
 
-    Private Sub OnOkClick(a As Object, b As EventArgs) Handles btn_ok.Click
+    Private Sub OnOkClick(sender As Object, e As EventArgs) Handles btn_ok.Click
         SettingsSave()
         ' Without KeepOriginal the source mesh is removed, and the result is added only when
         ' one exists.
@@ -173,7 +173,7 @@ Public Class VoxelizeMeshForm
         Me.Close()
     End Sub
 
-    Private Sub OnCancel(a As Object, b As EventArgs) Handles btn_cancel.Click
+    Private Sub OnCancel(sender As Object, e As EventArgs) Handles btn_cancel.Click
         Me.DialogResult = DialogResult.Cancel
         Me.Close()
     End Sub
@@ -201,7 +201,7 @@ Public Class VoxelizeMeshForm
 
     End Sub
 
-    Private Sub onVoxFinished(a As Object, b As EventArgs)
+    Private Sub onVoxFinished(sender As Object, e As EventArgs)
         busyUI(False)
 
         ' Clearing first leaves only the latest result in the preview.
@@ -216,15 +216,15 @@ Public Class VoxelizeMeshForm
         btn_ok.Enabled = If(_voxelizer.ResultMesh IsNot Nothing, True, False)
     End Sub
 
-    Private Sub onVoxFailed(a As Object, b As EventArgs)
+    Private Sub onVoxFailed(sender As Object, e As EventArgs)
         busyUI(False)
         ' OK follows whatever ResultMesh holds after the failure.
         btn_ok.Enabled = If(_voxelizer.ResultMesh IsNot Nothing, True, False)
     End Sub
-    Private Sub vox_progressUpdated(a As Object, b As VoxelizeMeshController.ProgressUpdatedEventArgs)
-        pbi_vox_progress.Text = b.Message
+    Private Sub vox_progressUpdated(sender As Object, e As VoxelizeMeshController.ProgressUpdatedEventArgs)
+        pbi_vox_progress.Text = e.Message
         ' The bar is kept within 0 to 100 whatever percentage is reported.
-        pbi_vox_progress.Value = Ranges.Clamp(0, 100, b.Percentage)
+        pbi_vox_progress.Value = Ranges.Clamp(0, 100, e.Percentage)
 
     End Sub
 

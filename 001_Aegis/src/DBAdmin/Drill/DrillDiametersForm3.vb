@@ -78,7 +78,7 @@ Public Class DrillDiametersForm3
         OkButton.Enabled = selectedRig.AvailableHoleDiameters.Count > 0 OrElse (Not AvailBitDataGrid Is Nothing AndAlso AvailBitDataGrid.Count > 0)
     End Sub
 
-    Private Sub Save_Button_Click(ByVal a As Object, ByVal b As EventArgs) Handles OkButton.Click
+    Private Sub Save_Button_Click(ByVal sender As Object, ByVal e As EventArgs) Handles OkButton.Click
         ' DialogResult is set before Close so the caller sees OK.
         DialogResult = DialogResult.OK
 
@@ -97,12 +97,12 @@ Public Class DrillDiametersForm3
         Close()
     End Sub
 
-    Private Sub Cancel_Button_Click(ByVal a As Object, ByVal b As EventArgs) Handles Cancel_Button.Click
+    Private Sub Cancel_Button_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Cancel_Button.Click
         DialogResult = DialogResult.Cancel
         Close()
     End Sub
 
-    Private Sub AddNewDiameterToolbarButton_Click(ByVal a As Object, ByVal b As EventArgs) Handles AddNewDiameterToolbarButton.Click
+    Private Sub AddNewDiameterToolbarButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AddNewDiameterToolbarButton.Click
         If AvailBitDataGrid Is Nothing Then
             AvailBitDataGrid = New List(Of DrillRigHoleDiameter)
         End If
@@ -114,7 +114,7 @@ Public Class DrillDiametersForm3
         BitDiameterGridControl.SetActiveRow(CType(BitDiameterGridControl.Rows.Item(BitDiameterGridControl.Rows.Count - 1), GridRow))
     End Sub
 
-    Private Sub RemoveSelectedDiameter(ByVal a As Object, ByVal b As EventArgs) Handles RemoveSelectedDiameterToolbarButton.Click
+    Private Sub RemoveSelectedDiameter(ByVal sender As Object, ByVal e As EventArgs) Handles RemoveSelectedDiameterToolbarButton.Click
         If BitDiameterGridControl.SelectedElements.Count <> 0 Then
             For Each indx As DrillRigHoleDiameter In BitDiameterGridControl.SelectedElements
                 ' Stored rig diameters are never removed here; only bits added in this dialog are
@@ -128,7 +128,7 @@ Public Class DrillDiametersForm3
         End If
     End Sub
 
-    Private Sub HandleShowAllAvailBits(ByVal a As Object, ByVal b As EventArgs) Handles sw_showAll.ValueChanged
+    Private Sub HandleShowAllAvailBits(ByVal sender As Object, ByVal e As EventArgs) Handles sw_showAll.ValueChanged
         PopulateAvailableBitsToGridControl()
     End Sub
 
@@ -150,15 +150,15 @@ Public Class DrillDiametersForm3
         Common.EnumerableEx.Grid_Refill(BitDiameterGridControl, AllAvailBitDataGrid)
     End Sub
 
-    Private Sub ButtonItem1_Click(ByVal a As Object, ByVal b As EventArgs) Handles PrintButton.Click
+    Private Sub ButtonItem1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles PrintButton.Click
         HandlePrint()
     End Sub
 
-    Private Sub MenuItemCopyToClipBoard_Click(ByVal a As Object, ByVal b As EventArgs) Handles ButtonCopyClipboard.Click
+    Private Sub MenuItemCopyToClipBoard_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonCopyClipboard.Click
         CopyToClipboard()
     End Sub
 
-    Private Sub ButtonSendToPrinter_Click(ByVal a As Object, ByVal b As EventArgs) Handles ButtonSendToPrinter.Click
+    Private Sub ButtonSendToPrinter_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonSendToPrinter.Click
         HandlePrint()
     End Sub
 
@@ -174,7 +174,7 @@ Public Class DrillDiametersForm3
         Clipboard.SetDataObject(screenImage, True)
     End Sub
 
-    Private Sub HandleHelpRequested(ByVal a As Object, ByVal b As CancelEventArgs)
+    Private Sub HandleHelpRequested(ByVal sender As Object, ByVal e As CancelEventArgs)
         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_ACTIVE_DRILL_INFORMATION_WINDOW)
     End Sub
 

@@ -243,12 +243,12 @@ Partial Public Class ExplosiveForm3
     End Sub
 
 #Disable Warning
-    Private Sub btn_help_Click(a As Object, b As EventArgs) Handles btn_help.Click
+    Private Sub btn_help_Click(sender As Object, e As EventArgs) Handles btn_help.Click
 #Enable Warning
         AegisHelp.ShowHelpTopicByID(TopicIds.HelpTopicIds.IDH_TOPIC_EXPLOSIVE_WINDOW)
     End Sub
 #Disable Warning
-    Private Sub sw_primer_required_ValueChanged(a As Object, b As EventArgs) Handles sw_primer_required.ValueChanged
+    Private Sub sw_primer_required_ValueChanged(sender As Object, e As EventArgs) Handles sw_primer_required.ValueChanged
 #Enable Warning
         ' Primer weight and detonator sensitivity are exclusive. With a primer required only the
         ' weight is editable, and without one only the sensitivity. In read-only mode both stay
@@ -266,7 +266,7 @@ Partial Public Class ExplosiveForm3
 
 
 #Disable Warning
-    Private Sub VODParameterSelectedIndexChanged(a As Object, b As EventArgs)
+    Private Sub VODParameterSelectedIndexChanged(sender As Object, e As EventArgs)
 #Enable Warning
         ' Order matters here: the explosive gets the new curve first, then the grid and the
         ' calculations read it.
@@ -276,7 +276,7 @@ Partial Public Class ExplosiveForm3
     End Sub
 
 #Disable Warning
-    Private Sub ButtonVODParameters_Click(a As Object, b As EventArgs) Handles ButtonVODParameters.Click
+    Private Sub ButtonVODParameters_Click(sender As Object, e As EventArgs) Handles ButtonVODParameters.Click
 #Enable Warning
         ' The editor works on a clone, so Cancel leaves this explosive untouched. Parameters and
         ' diameters are copied back only on OK.
@@ -299,7 +299,7 @@ Partial Public Class ExplosiveForm3
         End Using
     End Sub
 
-    Private Sub colorpicker_explosive_SelectedColorChanged(a As Object, b As EventArgs) Handles colorpicker_explosive.SelectedColorChanged
+    Private Sub colorpicker_explosive_SelectedColorChanged(sender As Object, e As EventArgs) Handles colorpicker_explosive.SelectedColorChanged
         If Controller.Explosive IsNot Nothing Then
             Controller.Explosive.Color = colorpicker_explosive.SelectedColor
         End If
@@ -307,20 +307,20 @@ Partial Public Class ExplosiveForm3
     End Sub
 
 #Disable Warning
-    Private Sub OK_Button_Click(a As Object, b As EventArgs) Handles ButtonOK.Click
+    Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles ButtonOK.Click
 #Enable Warning
         ' Set before Close so the caller of ShowDialog receives it.
         DialogResult = DialogResult.OK
         Close()
     End Sub
 #Disable Warning
-    Private Sub ButtonCancel_Click(a As Object, b As EventArgs) Handles ButtonCancel.Click
+    Private Sub ButtonCancel_Click(sender As Object, e As EventArgs) Handles ButtonCancel.Click
 #Enable Warning
         DialogResult = DialogResult.Cancel
         Close()
     End Sub
 #Disable Warning
-    Private Sub btn_close_Click(a As Object, b As EventArgs) Handles btn_close.Click
+    Private Sub btn_close_Click(sender As Object, e As EventArgs) Handles btn_close.Click
 #Enable Warning
         Close()
     End Sub

@@ -196,29 +196,29 @@ Namespace DBAdmin.Primer
 
         Public Property GridControl As Stroma.Grid.GridControl Implements ITabbedDocument.GridControl
 
-        Private Sub ButtonOK_Click(a As Object, b As EventArgs) Handles ButtonOK.Click
+        Private Sub ButtonOK_Click(sender As Object, e As EventArgs) Handles ButtonOK.Click
             ' DialogResult is set before Close so that a caller reading it after the form closes
             ' sees OK or Cancel.
             DialogResult = DialogResult.OK
             Close()
         End Sub
 
-        Private Sub ButtonCancel_Click(a As Object, b As EventArgs) Handles ButtonCancel.Click
+        Private Sub ButtonCancel_Click(sender As Object, e As EventArgs) Handles ButtonCancel.Click
             DialogResult = DialogResult.Cancel
             Close()
         End Sub
 
-        Private Sub PrimerColorPicker_SelectedColorChanged(a As Object, b As EventArgs) Handles PrimerColorPicker.SelectedColorChanged
+        Private Sub PrimerColorPicker_SelectedColorChanged(sender As Object, e As EventArgs) Handles PrimerColorPicker.SelectedColorChanged
             ' The colour goes straight into the current primer. A change made before Primer is
             ' assigned is dropped.
             If _Primer IsNot Nothing Then _Primer.Color = PrimerColorPicker.SelectedColor
         End Sub
 
-        Private Sub btn_auto_show_unit_selectors_ShowUnitSelectorsCheckedChanged(a As Object, b As EventArgs) Handles btn_options.ShowUnitSelectorsCheckedChanged
+        Private Sub btn_auto_show_unit_selectors_ShowUnitSelectorsCheckedChanged(sender As Object, e As EventArgs) Handles btn_options.ShowUnitSelectorsCheckedChanged
             ShowUnitSelectors(Me, btn_options.ShowUnitSelectorsChecked)
         End Sub
 
-        Private Sub btn_increase_digits_Click(a As Object, b As EventArgs) Handles btn_increase_digits.Click
+        Private Sub btn_increase_digits_Click(sender As Object, e As EventArgs) Handles btn_increase_digits.Click
             ' Keeps the decimal count between 0 and 15. It starts at 0 whatever the inputs show,
             ' and the limit value is applied again when a click hits the bound.
             If _NumberOfDecimals < 15 Then
@@ -227,7 +227,7 @@ Namespace DBAdmin.Primer
             ChangeNumberOfDecimals(Me, _NumberOfDecimals)
 
         End Sub
-        Private Sub btn_decrease_digits_Click(a As Object, b As EventArgs) Handles btn_decrease_digits.Click
+        Private Sub btn_decrease_digits_Click(sender As Object, e As EventArgs) Handles btn_decrease_digits.Click
             If _NumberOfDecimals > 0 Then
                 _NumberOfDecimals -= 1
             End If
@@ -239,7 +239,7 @@ Namespace DBAdmin.Primer
         End Sub
 
 
-        Private Sub btn_copy_Click(a As Object, b As EventArgs) Handles btn_copy.Click, btn_copy.CopyExcelClick
+        Private Sub btn_copy_Click(sender As Object, e As EventArgs) Handles btn_copy.Click, btn_copy.CopyExcelClick
             ' The tab is the first character of a resource string, so an empty resource makes
             ' First throw. Both the plain click and the Excel copy go through here, so both
             ' produce tab-separated text.
@@ -287,7 +287,7 @@ Namespace DBAdmin.Primer
             myInfo.AppendLine(String.Join(deliminator, {My.Resources.UI_Strings.str_Comments, Me.Primer.Comments}))
             Return myInfo.ToString
         End Function
-        Private Sub btn_save_to_db_Click(a As Object, b As EventArgs) Handles btn_add_primer.Click
+        Private Sub btn_save_to_db_Click(sender As Object, e As EventArgs) Handles btn_add_primer.Click
             DatabaseDialogHelpers(Of UUBase.Common.Core.Primer).AddItemToDatabase(_global.ActiveRepository.Primers,
                                                                                   _global,
                                                                                   Me,
