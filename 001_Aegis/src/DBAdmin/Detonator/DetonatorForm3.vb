@@ -334,28 +334,28 @@ Public Class DetonatorForm3
                 ' From here the detonator holds a new filtered list. The binding list keeps
                 ' wrapping the list it was built from, so the two are no longer the same object.
                 Me.Detonator.PyrotechnicDelays = New List(Of DetonatorDelay)
-                Dim num = 0
+                Dim rowIndex = 0
                 For Each i In Me._delay_binding_list
-                    If Not IsUniqueDelayNumber(i.DelayNumber, num) Then
+                    If Not IsRepeatedDelayNumber(i.DelayNumber, rowIndex) Then
                         Me.Detonator.PyrotechnicDelays.Add(i)
                     End If
-                    num += 1
+                    rowIndex += 1
                 Next
 
         End Select
     End Sub
 
     ''' <summary>
-    ''' Returns True only when a row before index b already has delay number a, so a True result
-    ''' marks a repeat and the caller keeps a row only on False. Rows from b onward are scanned but
+    ''' Returns True only when a row before index rowIndex already has delay number delayNumber, so a True result
+    ''' marks a repeat and the caller keeps a row only on False. Rows from rowIndex onward are scanned but
     ''' never match. With delay numbers 1, 2, 1, the third row finds the first and is left out.
     ''' </summary>
-    Private Function IsUniqueDelayNumber(ByVal a As Double, ByVal b As Integer) As Boolean
+    Private Function IsRepeatedDelayNumber(ByVal delayNumber As Double, ByVal rowIndex As Integer) As Boolean
         If Me._delay_binding_list IsNot Nothing Then
             Dim length = Me._delay_binding_list.Count - 1
             Dim i = 0
             While i <= length
-                If Me._delay_binding_list.Item(i).DelayNumber = a AndAlso (i < b) Then
+                If Me._delay_binding_list.Item(i).DelayNumber = delayNumber AndAlso (i < rowIndex) Then
                     'Sync Detected
                     Return True
                 End If
@@ -389,25 +389,25 @@ Public Class DetonatorForm3
     ''' </summary>
     Private Sub _leg_binding_list_ListChanged(sender As Object, e As System.ComponentModel.ListChangedEventArgs) Handles _leg_binding_list.ListChanged
         Me.Detonator.LegLengths = New List(Of DetonatorLegLength)
-        Dim num = 0
+        Dim rowIndex = 0
         For Each i In Me._leg_binding_list
-            If i.LegLength <> 0 AndAlso IsUniqueLegLength(i.LegLength, num) = False Then
+            If i.LegLength <> 0 AndAlso IsRepeatedLegLength(i.LegLength, rowIndex) = False Then
                 Me.Detonator.LegLengths.Add(i)
             End If
-            num += 1
+            rowIndex += 1
         Next
     End Sub
 
     ''' <summary>
-    ''' Same rule as IsUniqueDelayNumber: True means an earlier row already holds this leg length,
+    ''' Same rule as IsRepeatedDelayNumber: True means an earlier row already holds this leg length,
     ''' so the first occurrence is the one kept.
     ''' </summary>
-    Private Function IsUniqueLegLength(ByVal a As Double, ByVal b As Integer) As Boolean
+    Private Function IsRepeatedLegLength(ByVal legLength As Double, ByVal rowIndex As Integer) As Boolean
         If Me._leg_binding_list IsNot Nothing Then
             Dim length = Me._leg_binding_list.Count - 1
             Dim i = 0
             While i <= length
-                If Me._leg_binding_list.Item(i).LegLength = a AndAlso (i < b) Then
+                If Me._leg_binding_list.Item(i).LegLength = legLength AndAlso (i < rowIndex) Then
                     'Sync Detected
                     Return True
                 End If
