@@ -373,11 +373,11 @@ Partial Public Class RelativeHolesPositions
     End Sub
 
     Private Function Make_Sure_If_Last_Holes_Are_Overlaping_VeeConsidered(ByVal highestPosotiveP As Point3, ByVal highestNegativeP As Point3, ByVal ringIntersectionLine As Line, ByVal totalHolesRadius__ As Double) As Boolean
-        Dim flag As Boolean = (highestPosotiveP - highestNegativeP).dotProduct(ringIntersectionLine.Direction) < 0.0
+        Dim holesCrossed As Boolean = (highestPosotiveP - highestNegativeP).dotProduct(ringIntersectionLine.Direction) < 0.0
         If (Point3.distanceBetween(highestPosotiveP, highestNegativeP) < totalHolesRadius__) Then
             Return True
         End If
-        Return flag
+        Return holesCrossed
     End Function
 
     ''' <summary>

@@ -405,14 +405,14 @@ Partial Public Class Scenario
             End If
             If bin.ReadBoolean() Then ' Charge list
                 bin.ReadInt32() 'num_rings
-                Dim num As Integer = bin.ReadInt32()
-                For i As Integer = 1 To num
+                Dim count As Integer = bin.ReadInt32()
+                For i As Integer = 1 To count
                     bin.ReadDouble()
                 Next
-                ' This loop runs num + 1 times (0 To num), so it reads one more triple than
-                ' the num doubles above. The bounds must match old files exactly for the
+                ' This loop runs count + 1 times (0 To count), so it reads one more triple than
+                ' the count doubles above. The bounds must match old files exactly for the
                 ' following fields to stay aligned.
-                For j As Integer = 0 To num
+                For j As Integer = 0 To count
                     bin.ReadDouble()
                     bin.ReadDouble()
                     bin.ReadString()

@@ -68,9 +68,9 @@ Public Class SlotCostTableHeader
             Case TableField.CostObjectName
                 Return costItem.CostModelRuleName
             Case TableField.CostObjectQuantity
-                Dim num As Double = _roundingProvider.Round(costItem.Quantity)
+                Dim roundedQuantity As Double = _roundingProvider.Round(costItem.Quantity)
 
-                Dim quantityTitleString As String = num.ToString(CultureInfo.CurrentCulture)
+                Dim quantityTitleString As String = roundedQuantity.ToString(CultureInfo.CurrentCulture)
                 Return If(_unitPostfix = PostfixOptions.Values, String.Format(CultureInfo.CurrentCulture, "{0} {1}", quantityTitleString, costItem.CostModelRuleUnits), quantityTitleString)
 
             Case TableField.CostObjectGroup
@@ -79,16 +79,16 @@ Public Class SlotCostTableHeader
                 Return costItem.CostModelRuleUnits
             ' The currency symbol follows the number after a space, and only in Values mode.
             Case TableField.CostObjectUnitCost
-                Dim num As Double = _roundingProvider.Round(costItem.CostModelRuleCost)
+                Dim roundedCost As Double = _roundingProvider.Round(costItem.CostModelRuleCost)
 
-                Dim costTitleString As String = num.ToString(CultureInfo.CurrentCulture)
+                Dim costTitleString As String = roundedCost.ToString(CultureInfo.CurrentCulture)
                 Dim unitCostString As String = If(_unitPostfix = PostfixOptions.Values, String.Format(CultureInfo.CurrentCulture, "{0} {1}", costTitleString, currency_symbol), costTitleString)
                 Return unitCostString
             Case TableField.CostObjectTotal
 
-                Dim num As Double = _roundingProvider.Round(costItem.TotalCostOfItem)
+                Dim roundedTotal As Double = _roundingProvider.Round(costItem.TotalCostOfItem)
 
-                Dim costTotalString As String = num.ToString(CultureInfo.CurrentCulture)
+                Dim costTotalString As String = roundedTotal.ToString(CultureInfo.CurrentCulture)
                 Dim totalCostString As String = If(_unitPostfix = PostfixOptions.Values, String.Format(CultureInfo.CurrentCulture, "{0} {1}", costTotalString, currency_symbol), costTotalString)
 
                 Return totalCostString

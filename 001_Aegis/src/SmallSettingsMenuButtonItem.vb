@@ -52,9 +52,7 @@ Public Class SmallSettingsMenuButtonItem
         End Get
         Set(ByVal value As String)
             ' Assign only when the text differs, so setting an unchanged value does nothing.
-            Dim b As Boolean = String.Equals(MyBase.Text, value)
-
-            If Not b Then
+            If Not String.Equals(MyBase.Text, value) Then
                 MyBase.Text = value
             End If
         End Set

@@ -57,13 +57,13 @@ Public Class TimingGridRowHole
         End Get
         Set(ByVal value As String)
             If _hole IsNot Nothing Then
-                Dim num As Double
-                If ProcessInputString(value, num) Then
+                Dim delayNumber As Double
+                If ProcessInputString(value, delayNumber) Then
                     Dim primers As New List(Of PrimingPoint)
                     For Each currentCharge As Charge In _hole.Charges
                         primers.AddRange(currentCharge.primingPoints)
                     Next
-                    OnDelayNumberChangeRequested(primers, num)
+                    OnDelayNumberChangeRequested(primers, delayNumber)
                 End If
                 OnPropertyChanged(PI_DELAY)
             End If

@@ -210,11 +210,11 @@ Partial Public Class UnitChargeCalculatorView
 
         ' The unit charge is rebuilt from controller state, so the copied values follow the
         ' controller rather than the text in the inputs. The middle argument is passed as 0.0.
-        Dim b = New BasicPattern(Controller.HoleDiameter, 0.0, Controller.Burden)
-        ' obj can be Nothing. Every row below still writes its label, with an empty value. The
-        ' explosive and rock names come from the controller, so they can appear even when obj is
+        Dim pattern = New BasicPattern(Controller.HoleDiameter, 0.0, Controller.Burden)
+        ' unitCharge can be Nothing. Every row below still writes its label, with an empty value. The
+        ' explosive and rock names come from the controller, so they can appear even when unitCharge is
         ' Nothing.
-        Dim obj As UUBase.Common.Core.Break.UnitCharge = UnitChargeFactory.ConstructUnitCharge(b, Controller.SelectedRock, Controller.LoadedExplosive)
+        Dim unitCharge As UUBase.Common.Core.Break.UnitCharge = UnitChargeFactory.ConstructUnitCharge(pattern, Controller.SelectedRock, Controller.LoadedExplosive)
 
         ' The generated-at line uses UTC time.
         Dim dtm = DateTime.UtcNow
@@ -230,95 +230,95 @@ Partial Public Class UnitChargeCalculatorView
         ' Each value is formatted against its matching input control and given the separator, so
         ' the copied unit sits in its own column after the value.
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Hole_Diameter,
-                                                    If(obj Is Nothing, String.Empty, obj.Pattern.HoleDiameter.FormatDecimalWithUnitsHideZeros(Me.dui_hole_diameter, separator, True, True))).AppendLine()
+                                                    If(unitCharge Is Nothing, String.Empty, unitCharge.Pattern.HoleDiameter.FormatDecimalWithUnitsHideZeros(Me.dui_hole_diameter, separator, True, True))).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Burden,
-                                                    If(obj Is Nothing, String.Empty, obj.Pattern.Burden.FormatDecimalWithUnitsHideZeros(Me.dui_current_pattern_burden, separator, True, True))).AppendLine()
+                                                    If(unitCharge Is Nothing, String.Empty, unitCharge.Pattern.Burden.FormatDecimalWithUnitsHideZeros(Me.dui_current_pattern_burden, separator, True, True))).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Explosive,
                                                   If(Me.Controller.SelectedExplosive Is Nothing, String.Empty, Me.Controller.SelectedExplosive.Name)).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Charge_Diameter,
-                                                    If(obj Is Nothing, String.Empty, obj.Explosive.LoadedDiameter.FormatDecimalWithUnitsHideZeros(Me.dui_charge_diameter, separator, True, True))).AppendLine()
+                                                    If(unitCharge Is Nothing, String.Empty, unitCharge.Explosive.LoadedDiameter.FormatDecimalWithUnitsHideZeros(Me.dui_charge_diameter, separator, True, True))).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Charge_Density,
-                                                    If(obj Is Nothing, String.Empty, obj.Explosive.SourceExplosive.LoadedDensity.FormatDecimalWithUnitsHideZeros(Me.dui_charge_density, separator, True, True))).AppendLine()
+                                                    If(unitCharge Is Nothing, String.Empty, unitCharge.Explosive.SourceExplosive.LoadedDensity.FormatDecimalWithUnitsHideZeros(Me.dui_charge_density, separator, True, True))).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Detonation_Velocity,
-                                                      If(obj Is Nothing, String.Empty, obj.Explosive.DetonationVelocity.FormatDecimalWithUnitsHideZeros(Me.dui_vod_at_charge_diameter, separator, True, True))).AppendLine()
+                                                      If(unitCharge Is Nothing, String.Empty, unitCharge.Explosive.DetonationVelocity.FormatDecimalWithUnitsHideZeros(Me.dui_vod_at_charge_diameter, separator, True, True))).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Ideal_Detonation_Velocity,
-                                                      If(obj Is Nothing, String.Empty, obj.Explosive.SourceExplosive.IdealVelocity.FormatDecimalWithUnitsHideZeros(Me.dui_ideal_detonation_velocity, separator, True, True))).AppendLine()
+                                                      If(unitCharge Is Nothing, String.Empty, unitCharge.Explosive.SourceExplosive.IdealVelocity.FormatDecimalWithUnitsHideZeros(Me.dui_ideal_detonation_velocity, separator, True, True))).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Bulk_Internal_Energy,
-                                                      If(obj Is Nothing, String.Empty, obj.Explosive.InternalEnergy.FormatDecimalWithUnitsHideZeros(Me.dui_bulk_internal_energy, separator, True, True))).AppendLine()
+                                                      If(unitCharge Is Nothing, String.Empty, unitCharge.Explosive.InternalEnergy.FormatDecimalWithUnitsHideZeros(Me.dui_bulk_internal_energy, separator, True, True))).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Rock,
                                          If(Me.Controller.SelectedRock Is Nothing, String.Empty, Me.Controller.SelectedRock.Name)).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Static_Tensile_Strength,
-                                                       If(obj Is Nothing, String.Empty, obj.Rock.StaticTensileStrength.FormatDecimalWithUnitsHideZeros(Me.dui_static_tensile_strength, separator, True, True))).AppendLine()
+                                                       If(unitCharge Is Nothing, String.Empty, unitCharge.Rock.StaticTensileStrength.FormatDecimalWithUnitsHideZeros(Me.dui_static_tensile_strength, separator, True, True))).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Static_Compressive_Strength,
-                                                       If(obj Is Nothing, String.Empty, obj.Rock.StaticCompressiveStrength.FormatDecimalWithUnitsHideZeros(Me.dui_static_compressive_strength, separator, True, True))).AppendLine()
+                                                       If(unitCharge Is Nothing, String.Empty, unitCharge.Rock.StaticCompressiveStrength.FormatDecimalWithUnitsHideZeros(Me.dui_static_compressive_strength, separator, True, True))).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Wave_Velocity,
-                                                       If(obj Is Nothing, String.Empty, obj.Rock.PWaveVelocity.FormatDecimalWithUnitsHideZeros(Me.dui_pwave, separator, True, True))).AppendLine()
+                                                       If(unitCharge Is Nothing, String.Empty, unitCharge.Rock.PWaveVelocity.FormatDecimalWithUnitsHideZeros(Me.dui_pwave, separator, True, True))).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Wave_Velocity1,
-                                                       If(obj Is Nothing, String.Empty, obj.Rock.SWaveVelocity.FormatDecimalWithUnitsHideZeros(Me.dui_swave, separator, True, True))).AppendLine()
+                                                       If(unitCharge Is Nothing, String.Empty, unitCharge.Rock.SWaveVelocity.FormatDecimalWithUnitsHideZeros(Me.dui_swave, separator, True, True))).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Crack_Velocity,
-                                                             If(obj Is Nothing, String.Empty, obj.Rock.CrackVelocity.FormatDecimalWithUnitsHideZeros(Me.dui_crack_velocity, separator, True, True))).AppendLine()
+                                                             If(unitCharge Is Nothing, String.Empty, unitCharge.Rock.CrackVelocity.FormatDecimalWithUnitsHideZeros(Me.dui_crack_velocity, separator, True, True))).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Density,
-                                                      If(obj Is Nothing, String.Empty, obj.Rock.Density.FormatDecimalWithUnitsHideZeros(Me.dui_rock_density, separator, True, True))).AppendLine()
+                                                      If(unitCharge Is Nothing, String.Empty, unitCharge.Rock.Density.FormatDecimalWithUnitsHideZeros(Me.dui_rock_density, separator, True, True))).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Dynamic_Tensile_Strength,
-                                                       If(obj Is Nothing, String.Empty, obj.Rock.DynamicTensileStrength.FormatDecimalWithUnitsHideZeros(Me.dui_dynamic_tensile_strength, separator, True, True))).AppendLine()
+                                                       If(unitCharge Is Nothing, String.Empty, unitCharge.Rock.DynamicTensileStrength.FormatDecimalWithUnitsHideZeros(Me.dui_dynamic_tensile_strength, separator, True, True))).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Dynamic_Compressive_Strength,
-                                                            If(obj Is Nothing, String.Empty, obj.Rock.DynamicCompressiveStrength.FormatDecimalWithUnitsHideZeros(Me.dui_dynamic_compressive_strength, separator, True, True))).AppendLine()
+                                                            If(unitCharge Is Nothing, String.Empty, unitCharge.Rock.DynamicCompressiveStrength.FormatDecimalWithUnitsHideZeros(Me.dui_dynamic_compressive_strength, separator, True, True))).AppendLine()
 
         ' RQD, RMR and JRC are written with plain ToString, so these rows carry no unit column and
         ' use the current culture's number format.
         data.AppendFormat(lbl, My.Resources.UI_Strings.String949,
-                                                       If(obj Is Nothing, String.Empty, obj.Rock.RQD.ToString())).AppendLine()
+                                                       If(unitCharge Is Nothing, String.Empty, unitCharge.Rock.RQD.ToString())).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_RMR,
-                                                       If(obj Is Nothing, String.Empty, obj.Rock.RMR.ToString())).AppendLine()
+                                                       If(unitCharge Is Nothing, String.Empty, unitCharge.Rock.RMR.ToString())).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_JRC,
-                                                       If(obj Is Nothing, String.Empty, obj.Rock.JRC.ToString())).AppendLine()
+                                                       If(unitCharge Is Nothing, String.Empty, unitCharge.Rock.JRC.ToString())).AppendLine()
 
         ' Scaled by 1000 because the time input's unit is milliseconds; for example, 0.0025
         ' becomes 2.5.
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Time_To_Free_Face,
-                                                             If(obj Is Nothing, String.Empty, (CType(obj.TimeToFreeFace, Double) * 1000).FormatDecimalWithUnitsHideZeros(Me.dui_time_to_free_face2, separator, True, True))).AppendLine()
+                                                             If(unitCharge Is Nothing, String.Empty, (unitCharge.TimeToFreeFace * 1000).FormatDecimalWithUnitsHideZeros(Me.dui_time_to_free_face2, separator, True, True))).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Internal_Surface_Area,
-                                                             If(obj Is Nothing, String.Empty, CType(obj.SurfaceArea, Double).FormatDecimalWithUnitsHideZeros(Me.dui_internal_surface_area, separator, True, True))).AppendLine()
+                                                             If(unitCharge Is Nothing, String.Empty, unitCharge.SurfaceArea.FormatDecimalWithUnitsHideZeros(Me.dui_internal_surface_area, separator, True, True))).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Unit_Charge_Length,
-                                                             If(obj Is Nothing, String.Empty, CType(obj.Length, Double).FormatDecimalWithUnitsHideZeros(Me.dui_unit_charge_length2, separator, True, True))).AppendLine()
+                                                             If(unitCharge Is Nothing, String.Empty, unitCharge.Length.FormatDecimalWithUnitsHideZeros(Me.dui_unit_charge_length2, separator, True, True))).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Unit_Charge_Volume,
-                                                             If(obj Is Nothing, String.Empty, CType(obj.Volume, Double).FormatDecimalWithUnitsHideZeros(Me.dui_unit_charge_volume2, separator, True, True))).AppendLine()
+                                                             If(unitCharge Is Nothing, String.Empty, unitCharge.Volume.FormatDecimalWithUnitsHideZeros(Me.dui_unit_charge_volume2, separator, True, True))).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Unit_Charge_Weight,
-                                                             If(obj Is Nothing, String.Empty, CType(obj.Weight, Double).FormatDecimalWithUnitsHideZeros(Me.dui_unit_charge_weight2, separator, True, True))).AppendLine()
+                                                             If(unitCharge Is Nothing, String.Empty, unitCharge.Weight.FormatDecimalWithUnitsHideZeros(Me.dui_unit_charge_weight2, separator, True, True))).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Unit_Charge_Energy,
-                                                              If(obj Is Nothing, String.Empty, CType(obj.Energy, Double).FormatDecimalWithUnitsHideZeros(Me.dui_unit_charge_energy2, separator, True, True))).AppendLine()
+                                                              If(unitCharge Is Nothing, String.Empty, unitCharge.Energy.FormatDecimalWithUnitsHideZeros(Me.dui_unit_charge_energy2, separator, True, True))).AppendLine()
 
-        data.AppendFormat(lbl, My.Resources.UI_Strings.str_Unit_Charge_Impulse, If(obj Is Nothing, String.Empty,
-                                                                             CType(obj.ImpulseForce, Double).FormatDecimalWithUnitsHideZeros(Me.dui_impulse_force, separator, True, True))).AppendLine()
+        data.AppendFormat(lbl, My.Resources.UI_Strings.str_Unit_Charge_Impulse, If(unitCharge Is Nothing, String.Empty,
+                                                                             unitCharge.ImpulseForce.FormatDecimalWithUnitsHideZeros(Me.dui_impulse_force, separator, True, True))).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Explosive_Detonation_Pressure,
-                                                     If(obj Is Nothing, String.Empty, obj.Explosive.DetonationPressure.FormatDecimalWithUnitsHideZeros(Me.dui_explosive_detonation_pressure, separator, True, True))).AppendLine()
+                                                     If(unitCharge Is Nothing, String.Empty, unitCharge.Explosive.DetonationPressure.FormatDecimalWithUnitsHideZeros(Me.dui_explosive_detonation_pressure, separator, True, True))).AppendLine()
 
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Thermochemical_Pressure,
-                                                      If(obj Is Nothing, String.Empty, obj.Explosive.ThermoChemicalPressure.FormatDecimalWithUnitsHideZeros(Me.dui_thermochemical_pressure, separator, True, True))).AppendLine()
+                                                      If(unitCharge Is Nothing, String.Empty, unitCharge.Explosive.ThermoChemicalPressure.FormatDecimalWithUnitsHideZeros(Me.dui_thermochemical_pressure, separator, True, True))).AppendLine()
 
         ' The comments row has no unit column either.
         data.AppendFormat(lbl, My.Resources.UI_Strings.str_Comments,
