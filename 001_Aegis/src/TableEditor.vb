@@ -124,12 +124,12 @@ Public Class TableEditor
         ' Cut copies first and deletes second. Deleting first would put emptied cells on the
         ' clipboard. The tab separator keeps the values in separate columns when pasted into a
         ' spreadsheet.
-        CopyCellsToClipboard(StromaGrid1.PrimaryGrid, Chr(9))
+        CopyCellsToClipboard(StromaGrid1.PrimaryGrid, ControlChars.Tab)
         StromaGrid1.DeleteSelectedItems()
     End Sub
 
     Private Sub btn_copy_Click(sender As Object, e As EventArgs) Handles btn_copy.Click
-        CopyCellsToClipboard(StromaGrid1.PrimaryGrid, Chr(9))
+        CopyCellsToClipboard(StromaGrid1.PrimaryGrid, ControlChars.Tab)
     End Sub
 
     Private Sub removeColumnButton_Click(sender As Object, e As EventArgs) Handles removeColumnButton.Click

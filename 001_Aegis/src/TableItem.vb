@@ -523,8 +523,8 @@ Public MustInherit Class TableItem
     Private Function WrapInQuotes(ByVal value As String, ByVal delimiter As Char) As String
         ' Quoting is only applied when the value holds the delimiter, a newline or a double quote.
         ' Embedded quotes are doubled and newlines become spaces, so each row stays on one line.
-        If value.Contains(delimiter) OrElse value.Contains(Environment.NewLine) OrElse value.Contains(ChrW(34)) Then
-            value = value.Replace(ChrW(34), ChrW(34) & ChrW(34))
+        If value.Contains(delimiter) OrElse value.Contains(Environment.NewLine) OrElse value.Contains(ControlChars.Quote) Then
+            value = value.Replace(ControlChars.Quote, ControlChars.Quote & ControlChars.Quote)
             value = value.Replace(Environment.NewLine, ChrW(32))
             Return String.Format("""{0}""", value)
         Else

@@ -308,9 +308,9 @@ Partial Public Class TimingManager
     End Function
 
     Private Sub TimingManager_KeyDown(sender As Object, e As KeyEventArgs)
-        If System.Windows.Forms.Control.ModifierKeys = Keys.Control AndAlso e.KeyValue = 90 Then
+        If System.Windows.Forms.Control.ModifierKeys = Keys.Control AndAlso e.KeyValue = Keys.Z Then
             Controller.InteractionObject.Undo()
-        ElseIf System.Windows.Forms.Control.ModifierKeys = Keys.Control AndAlso e.KeyValue = 89 Then
+        ElseIf System.Windows.Forms.Control.ModifierKeys = Keys.Control AndAlso e.KeyValue = Keys.Y Then
             Controller.InteractionObject.Redo()
         End If
         If System.Windows.Forms.Control.ModifierKeys = Keys.Control Then

@@ -179,7 +179,7 @@ Partial Public Class UnitChargeCalculatorView
 
     Private Sub CopyAsTSV_Click(sender As Object, e As EventArgs) Handles btn_copy.Click, btn_copy.CopyExcelClick
         ' Character 9 is a tab. The Excel copy uses the same tab-separated text.
-        Copy(Convert.ToChar(9))
+        Copy(ControlChars.Tab)
     End Sub
 
     Private Sub CopyAsCSV_Click(sender As Object, e As EventArgs) Handles btn_copy.CopyCSVClick

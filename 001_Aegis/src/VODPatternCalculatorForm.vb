@@ -332,7 +332,7 @@ Partial Public Class VODPatternCalculatorForm
 
     Private Sub CopyData(sender As Object, e As EventArgs) Handles btn_copy.Click
         ' Character 9 is the tab, which spreadsheet paste splits into columns.
-        StringBuilderExtensions.CopyDataToClipboard(CompileDataToDelimitedFormat(Convert.ToChar(9), False))
+        StringBuilderExtensions.CopyDataToClipboard(CompileDataToDelimitedFormat(ControlChars.Tab, False))
     End Sub
 
     Private Sub CopyDataToExcel(sender As Object, e As EventArgs) Handles btn_copy.CopyCSVClick
@@ -341,7 +341,7 @@ Partial Public Class VODPatternCalculatorForm
     End Sub
 
     Private Sub CopyDataToClipboard(sender As Object, e As EventArgs) Handles btn_copy.CopyExcelClick
-        StringBuilderExtensions.CopyDataToClipboard(CompileDataToDelimitedFormat(Convert.ToChar(9), False))
+        StringBuilderExtensions.CopyDataToClipboard(CompileDataToDelimitedFormat(ControlChars.Tab, False))
     End Sub
 
     Private Sub btn_increase_digits_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_increase_digits.Click

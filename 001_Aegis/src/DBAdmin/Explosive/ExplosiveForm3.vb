@@ -330,7 +330,7 @@ Partial Public Class ExplosiveForm3
     ''' copy uses semicolons, and none of them adds the date stamp.
     ''' </summary>
     Private Sub btn_copy_Click(sender As Object, e As EventArgs) Handles btn_copy.Click
-        UUBase.Extensions.StringBuilderExtensions.CopyDataToClipboard(CompileDataToDelimitedFormat(Convert.ToChar(9), False))
+        UUBase.Extensions.StringBuilderExtensions.CopyDataToClipboard(CompileDataToDelimitedFormat(ControlChars.Tab, False))
     End Sub
 
     Private Sub btn_copy_CopyCSVClick(sender As Object, e As EventArgs) Handles btn_copy.CopyCSVClick
@@ -338,7 +338,7 @@ Partial Public Class ExplosiveForm3
     End Sub
 
     Private Sub btn_copy_CopyExcelClick(sender As Object, e As EventArgs) Handles btn_copy.CopyExcelClick
-        UUBase.Extensions.StringBuilderExtensions.CopyDataToClipboard(CompileDataToDelimitedFormat(Convert.ToChar(9), False))
+        UUBase.Extensions.StringBuilderExtensions.CopyDataToClipboard(CompileDataToDelimitedFormat(ControlChars.Tab, False))
     End Sub
 
     Private Sub btn_options_ShowUnitSelectorsCheckedChanged(sender As Object, e As EventArgs) Handles btn_options.ShowUnitSelectorsCheckedChanged

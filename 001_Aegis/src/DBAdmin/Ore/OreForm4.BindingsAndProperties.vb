@@ -235,7 +235,7 @@ Partial Public Class OreForm4 : Inherits ChildFormSuperClass : Implements ITabbe
     Private Sub btn_copy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_copy.Click
         ' Char 9 is a tab. Tab-separated text pastes into spreadsheet columns, and the Excel
         ' handler below produces the same output.
-        CompileDataToDelimitedFormat(Convert.ToChar(9), False).CopyDataToClipboard()
+        CompileDataToDelimitedFormat(ControlChars.Tab, False).CopyDataToClipboard()
     End Sub
 
     Private Sub btn_copy_CopyCSVClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_copy.CopyCSVClick
@@ -243,7 +243,7 @@ Partial Public Class OreForm4 : Inherits ChildFormSuperClass : Implements ITabbe
         CompileDataToDelimitedFormat(";"c, False).CopyDataToClipboard()
     End Sub
     Private Sub btn_copy_CopyExcelClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_copy.CopyExcelClick
-        CompileDataToDelimitedFormat(Convert.ToChar(9), False).CopyDataToClipboard()
+        CompileDataToDelimitedFormat(ControlChars.Tab, False).CopyDataToClipboard()
     End Sub
 
 

@@ -56,7 +56,7 @@ Namespace DBAdmin.Ore
         Private Sub _copy(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_copy.Click, btn_copy.CopyExcelClick
             ' Both the plain click and the Excel option copy tab-delimited text, which pastes into
             ' separate spreadsheet cells.
-            Me.SelectedRockView1.CompileDataToDelimitedFormat(Convert.ToChar(9), False).CopyDataToClipboard()
+            Me.SelectedRockView1.CompileDataToDelimitedFormat(ControlChars.Tab, False).CopyDataToClipboard()
         End Sub
 
         Private Sub _copycsv(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_copy.CopyCSVClick
