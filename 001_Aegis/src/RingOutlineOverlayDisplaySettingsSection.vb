@@ -84,23 +84,20 @@ Public Class RingOutlineOverlayDisplaySettingsSection
     'ON CHANGES
     Private Sub OnHoleChargeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbo_hole_charge.SelectedIndexChanged
         'hole charge
-        _container.MeasureFrom = CType(CType(Me.cbo_hole_charge.SelectedEnumValue, System.Enum), RingOutlineGenerator.MeasureFrom)
+        _container.MeasureFrom = CType(Me.cbo_hole_charge.SelectedEnumValue, RingOutlineGenerator.MeasureFrom)
 
     End Sub
-    ''' <summary>
-    ''' SelectedEnumValue is cast to System.Enum first, then to the target enum type.
-    ''' </summary>
     Private Sub OnOffsetModeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbo_offset_mode.SelectedIndexChanged
         'offset mode
-        _container.LeftRightOffsetMode = CType(CType(Me.cbo_offset_mode.SelectedEnumValue, System.Enum), RingOutlineGenerator.OffsetMode)
+        _container.LeftRightOffsetMode = CType(Me.cbo_offset_mode.SelectedEnumValue, RingOutlineGenerator.OffsetMode)
     End Sub
     Private Sub OnMeshTypeOverrideChanged() Handles cbo_mesh_type.SelectedIndexChanged
         'mesh type override
-        _container.MeshTypeToTrace = CType(CType(Me.cbo_mesh_type.SelectedEnumValue, System.Enum), AegisMesh.MeshType)
+        _container.MeshTypeToTrace = CType(Me.cbo_mesh_type.SelectedEnumValue, AegisMesh.MeshType)
     End Sub
     Private Sub OnIntersectionChanged() Handles cbo_intersection.SelectedIndexChanged
         'intersection point
-        _container.IntersectionLocation = CType(CType(Me.cbo_intersection.SelectedEnumValue, System.Enum), RingOutlineGenerator.IntersectionPoint)
+        _container.IntersectionLocation = CType(Me.cbo_intersection.SelectedEnumValue, RingOutlineGenerator.IntersectionPoint)
     End Sub
     ''' <summary>
     ''' The enum combos are not data-bound, so container changes reach them only here; every other
