@@ -84,8 +84,7 @@ Public Class ScenarioBlastsCostsTableHeader
         ' "n" uses the current culture's separators and default decimal count. With two digits,
         ' 1234.5 becomes "1,234.50" in en-US. The unit follows the number only when units go with
         ' the values.
-        Dim t = If(_unitPostfix = PostfixOptions.Values, String.Format("{0} {1}", temp.ToString("n"), costItem.CostModelRuleUnits), temp.ToString("n"))
-        Return t
+        Return If(_unitPostfix = PostfixOptions.Values, String.Format("{0} {1}", temp.ToString("n"), costItem.CostModelRuleUnits), temp.ToString("n"))
       Case TableField.CostObjectUnitCost
         Dim temp = _roundingProvider.Round(costItem.CostModelRuleCost)
         ' Rounding happens before the fixed two-decimal format, so a value rounded to fewer places

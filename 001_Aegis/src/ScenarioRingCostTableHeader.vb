@@ -140,8 +140,7 @@ Public Class ScenarioRingCostTableHeader
             Dim totalString = total.ToString("n2")
             ' This is formatted the same way as the per-row total, so the footer lines up with
             ' the Total column cells.
-            Dim result = If(_unitPostfix = PostfixOptions.Values, String.Format("{0:s} {1:s}", totalString, currentySymbol), totalString)
-            Return result
+            Return If(_unitPostfix = PostfixOptions.Values, String.Format("{0:s} {1:s}", totalString, currentySymbol), totalString)
         Else
             ' Only the Total column has a footer. Every other column shows an empty cell.
             Return String.Empty

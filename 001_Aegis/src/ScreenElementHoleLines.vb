@@ -104,8 +104,7 @@ Partial Public Class ScreenElementHoleLines
         ' Zero or one projected point cannot form a line.
         If points.Count <= 1 Then Return Nothing
 
-        Dim result = New PolylineF(points, sourceHole)
-        Return result
+        Return New PolylineF(points, sourceHole)
     End Function
 
 End Class

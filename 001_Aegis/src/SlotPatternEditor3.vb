@@ -1142,8 +1142,7 @@ Public Class SlotPatternEditor3
             End Function)
         ' Passes the Ids of all stored patterns except the one being edited to GetUniqueName,
         ' starting from str_Slot_.
-        Dim result As String = My.Resources.UI_Strings.str_Slot_.GetUniqueName(allSlots.Select(Function(s) s.Id).ToList, False, 0, False)
-        Return result
+        Return My.Resources.UI_Strings.str_Slot_.GetUniqueName(allSlots.Select(Function(s) s.Id).ToList, False, 0, False)
 
     End Function
 

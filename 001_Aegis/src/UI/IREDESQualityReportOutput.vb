@@ -882,9 +882,7 @@ Public Class IREDESQualityReportOutput
         Dim y = msOverFt.ConvertFromBase(p0.y)
         Dim z = msOverFt.ConvertFromBase(p0.z)
 
-        Dim p1 = New Point3(x, y, z)
-
-        Return p1
+        Return New Point3(x, y, z)
     End Function
 End Class
 End Namespace
