@@ -7,28 +7,28 @@ Public Class ReportLoadingErrorForm
 
     Dim _filenames As List(Of String)
     Dim _exceptions As List(Of Exception)
-    Dim grid_datasource As ComponentModel.BindingList(Of vo)
+    Dim grid_datasource As ComponentModel.BindingList(Of ReportLoadErrorRow)
 
     ''' <summary>One row per report file that failed to load, with the reason it failed.</summary>
     Public Sub New(ByVal filenames As List(Of String), ByVal exceptions As List(Of Exception))
         InitializeComponent()
         _filenames = filenames
         _exceptions = exceptions
-        grid_datasource = New ComponentModel.BindingList(Of vo)
+        grid_datasource = New ComponentModel.BindingList(Of ReportLoadErrorRow)
         For i As Integer = 0 To System.Math.Min(filenames.Count, exceptions.Count) - 1
-            grid_datasource.Add(New vo(filenames(i), exceptions(i)))
+            grid_datasource.Add(New ReportLoadErrorRow(filenames(i), exceptions(i)))
         Next
         grid_exceptions.DataSource = grid_datasource
-        Dim menu As New vm()
+        Dim menu As New OpenFolderContextMenu()
         AddHandler menu.click, AddressOf ContextMenuItemClick
         grid_exceptions.RowContextMenu = menu
     End Sub
 
     Public Sub OpenFileLocation(ByVal grid_container As GridContainer)
-        ' Anything other than a row bound to a vo, such as a group row, is ignored.
+        ' Anything other than a row bound to a ReportLoadErrorRow, such as a group row, is ignored.
         Dim grid_row As GridRow = TryCast(grid_container, GridRow)
         If grid_row Is Nothing Then Exit Sub
-        Dim grid_o As vo = TryCast(grid_row.DataItem, vo)
+        Dim grid_o As ReportLoadErrorRow = TryCast(grid_row.DataItem, ReportLoadErrorRow)
         If grid_o Is Nothing Then Exit Sub
 
         ' The path is wrapped in quotes so that spaces or commas in it do not split the argument.
@@ -49,7 +49,7 @@ Public Class ReportLoadingErrorForm
         Me.OpenFileLocation(e.GridRow)
 
     End Sub
-    Private Class vm
+    Private Class OpenFolderContextMenu
         Inherits CalteNor.BasicGridContextMenu
 
         Public Event click(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -71,7 +71,7 @@ Public Class ReportLoadingErrorForm
         End Sub
     End Class
 
-    Private Class vo
+    Private Class ReportLoadErrorRow
 
         Public Const Field_Path As String = "Path"
         Public Const Field_Filename As String = "Filename"

@@ -16,7 +16,7 @@ Public Class RingOutlineBridger
     ''' Bridge Base.
     ''' </summary>
     ''' <remarks></remarks>
-    Private Class bb
+    Private Class BridgeBase
         Public ReadOnly Property Ring As RingEntity
         Public ReadOnly Property Name As String
         Public ReadOnly Property Polyline As Polyline
@@ -107,7 +107,7 @@ Public Class RingOutlineBridger
     Public Function BridgeRings(rings As List(Of RingEntity)) As BridgeOutlineResults
         If rings Is Nothing Then Throw New ArgumentNullException(NameOf(rings))
 
-        Dim bridgeBases As List(Of bb) = getBridgeBases(rings)
+        Dim bridgeBases As List(Of BridgeBase) = getBridgeBases(rings)
 
         Return doBridge(bridgeBases)
     End Function
@@ -115,12 +115,12 @@ Public Class RingOutlineBridger
     Public Function BridgePaths(paths As List(Of AegisPath)) As BridgeOutlineResults
         If paths Is Nothing Then Throw New ArgumentNullException(NameOf(paths))
 
-        Dim bridgeBases As List(Of bb) = getBridgeBases(paths)
+        Dim bridgeBases As List(Of BridgeBase) = getBridgeBases(paths)
 
         Return doBridge(bridgeBases)
     End Function
 
-    Private Function doBridge(bridgeBases As List(Of bb)) As BridgeOutlineResults
+    Private Function doBridge(bridgeBases As List(Of BridgeBase)) As BridgeOutlineResults
         ' Fewer than two usable outlines yield empty results. Otherwise n bases give n-1
         ' bridges, in input order.
         If bridgeBases Is Nothing OrElse bridgeBases.Count < 2 Then
@@ -132,11 +132,11 @@ Public Class RingOutlineBridger
 
         ' Peek leaves the second base queued, so every base except the ends is used in two
         ' pairs. Flips made on it in one pair carry into the next.
-        Dim currentBB As New Queue(Of bb)(bridgeBases)
+        Dim currentBB As New Queue(Of BridgeBase)(bridgeBases)
 
         While currentBB.Count > 1
-            Dim rbb_1 As bb = currentBB.Dequeue
-            Dim rbb_2 As bb = currentBB.Peek
+            Dim rbb_1 As BridgeBase = currentBB.Dequeue
+            Dim rbb_2 As BridgeBase = currentBB.Peek
 
             Dim ringBridgeResult As BridgeOutlineResults = doPairwiseBridge(rbb_1, rbb_2)
             allMeshes.AddRange(ringBridgeResult.Meshes)
@@ -146,12 +146,12 @@ Public Class RingOutlineBridger
         Return New BridgeOutlineResults(allMeshes, allPaths)
     End Function
 
-    Private Function doPairwiseBridge(rbb_1 As bb,
-                                      rbb_2 As bb) As BridgeOutlineResults
+    Private Function doPairwiseBridge(rbb_1 As BridgeBase,
+                                      rbb_2 As BridgeBase) As BridgeOutlineResults
 
         '***Get rings for bridge.
-        Dim r_bottom As bb
-        Dim r_top As bb
+        Dim r_bottom As BridgeBase
+        Dim r_top As BridgeBase
 
         ' The outline with more points is the bottom. On a tie, the second base becomes the
         ' bottom.
@@ -266,8 +266,8 @@ Public Class RingOutlineBridger
         Return New BridgeOutlineResults(New AegisMeshList({bridgeMesh}), allPaths)
     End Function
 
-    Private Function buildRbridgeMesh(r_bottom As bb,
-                                      r_top As bb,
+    Private Function buildRbridgeMesh(r_bottom As BridgeBase,
+                                      r_top As BridgeBase,
                                       bridgePoints As List(Of Point3),
                                       bridgeIndexes As List(Of TrianglePointIndexSet),
                                       bColor As Color,
@@ -291,7 +291,7 @@ Public Class RingOutlineBridger
         .GroupName = "Bridge Mesh"}
     End Function
 
-    Private Function buildRingCapMesh(rb As bb,
+    Private Function buildRingCapMesh(rb As BridgeBase,
                                       bColor As Color) As CADMesh
 
         Return DevDeptHelpers.CreateSurface(rb.Polyline.Points,
@@ -342,8 +342,8 @@ Public Class RingOutlineBridger
         Return polylinePoints.Skip(shiftStart).Concat(polylinePoints.Take(shiftStart)).ToList()
     End Function
 
-    Private Function getBridgeBases(paths As List(Of AegisPath)) As List(Of bb)
-        Dim result As New List(Of bb)
+    Private Function getBridgeBases(paths As List(Of AegisPath)) As List(Of BridgeBase)
+        Dim result As New List(Of BridgeBase)
         For Each path As AegisPath In paths
             ' DirectCast throws if a path is not a PiecewiseLinearPath3.
             Dim pathOutline As New Polyline(DirectCast(path, PiecewiseLinearPath3).points)
@@ -353,7 +353,7 @@ Public Class RingOutlineBridger
                     ' Outlines under four points are skipped, so their neighbours are bridged
                     ' to each other directly.
                     If pathOutline.Points.Count >= 4 Then
-                        result.Add(New bb(path.Id, pathOutline))
+                        result.Add(New BridgeBase(path.Id, pathOutline))
                     End If
                 End If
             End If
@@ -362,8 +362,8 @@ Public Class RingOutlineBridger
         Return result
     End Function
 
-    Private Function getBridgeBases(rings As List(Of RingEntity)) As List(Of bb)
-        Dim result As New List(Of bb)
+    Private Function getBridgeBases(rings As List(Of RingEntity)) As List(Of BridgeBase)
+        Dim result As New List(Of BridgeBase)
         For Each r As RingEntity In rings
             Dim ringOutline As Polyline = _outlineGenerator.GetRingOutline(r)
 
@@ -372,7 +372,7 @@ Public Class RingOutlineBridger
                     ' Outlines under four points are skipped, so their neighbours are bridged
                     ' to each other directly.
                     If ringOutline.Points.Count >= 4 Then
-                        result.Add(New bb(r.Id, ringOutline))
+                        result.Add(New BridgeBase(r.Id, ringOutline))
                     End If
                 End If
             End If

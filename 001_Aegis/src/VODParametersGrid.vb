@@ -13,20 +13,20 @@ Public Class VODParametersGrid
     Private Col_CurveValue As DevComponents.DotNetBar.SuperGrid.GridColumn
     Private Col_BestFitValue As DevComponents.DotNetBar.SuperGrid.GridColumn
 
-    Private m_Rows As BindingList(Of vu)
+    Private m_Rows As BindingList(Of ParameterRow)
 
-    Private m_Val_m As vu
-    Private m_Val_n As vu
-    Private m_Val_c As vu
-    Private m_Val_Vi As vu
-    Private m_Val_ViIntercept As vu
-    Private m_Val_VelocityParameter As vu
+    Private m_Val_m As ParameterRow
+    Private m_Val_n As ParameterRow
+    Private m_Val_c As ParameterRow
+    Private m_Val_Vi As ParameterRow
+    Private m_Val_ViIntercept As ParameterRow
+    Private m_Val_VelocityParameter As ParameterRow
 
-    Private m_Val_CriticalDiameter As vu
-    Private m_Val_CriticalVelocity As vu
-    Private m_Val_IdealDiameter As vu
-    Private m_Val_IdealVelocity As vu
-    Private m_Val_Density As vu
+    Private m_Val_CriticalDiameter As ParameterRow
+    Private m_Val_CriticalVelocity As ParameterRow
+    Private m_Val_IdealDiameter As ParameterRow
+    Private m_Val_IdealVelocity As ParameterRow
+    Private m_Val_Density As ParameterRow
 
     Private m_Initialized As Boolean
     Private m_ShowBestFitColumn As Boolean
@@ -99,9 +99,9 @@ Public Class VODParametersGrid
     Private Sub ConfigureCurveValueColumn(ByVal readonlystatus As Boolean)
         With Col_CurveValue
             If readonlystatus Then
-                .EditorType = GetType(vt)
+                .EditorType = GetType(RowIncrementInPlaceDoubleInput)
             Else
-                .EditorType = GetType(vt)
+                .EditorType = GetType(RowIncrementInPlaceDoubleInput)
             End If
         End With
     End Sub
@@ -111,17 +111,17 @@ Public Class VODParametersGrid
         Dim Length_A As UUBase.Common.Math.Units.LengthConverter
         Dim DensityConverter As UUBase.Common.Math.Units.DensityConverter
 
-        m_Val_m = New vu(My.Resources.UI_Strings.String3436, 0, 0, DisplayBaseUnits, 0.05, Nothing)
+        m_Val_m = New ParameterRow(My.Resources.UI_Strings.String3436, 0, 0, DisplayBaseUnits, 0.05, Nothing)
         AddHandler m_Val_m.TextChanged, AddressOf m_CriticalDiameter_TextChanged
-        m_Val_n = New vu(My.Resources.UI_Strings.String3397, 0, 0, DisplayBaseUnits, 0.1, Nothing)
+        m_Val_n = New ParameterRow(My.Resources.UI_Strings.String3397, 0, 0, DisplayBaseUnits, 0.1, Nothing)
         AddHandler m_Val_n.TextChanged, AddressOf m_CriticalVelocity_TextChanged
-        m_Val_c = New vu(My.Resources.UI_Strings.String3398, 0, 0, DisplayBaseUnits, 0.05, Nothing)
+        m_Val_c = New ParameterRow(My.Resources.UI_Strings.String3398, 0, 0, DisplayBaseUnits, 0.05, Nothing)
         AddHandler m_Val_c.TextChanged, AddressOf m_VelocityParameter_TextChanged
-        m_Val_Vi = New vu(My.Resources.UI_Strings.str_Vi_Slope, 0, 0, DisplayBaseUnits, 100, Nothing)
+        m_Val_Vi = New ParameterRow(My.Resources.UI_Strings.str_Vi_Slope, 0, 0, DisplayBaseUnits, 100, Nothing)
         AddHandler m_Val_Vi.TextChanged, AddressOf m_IdealDiameter_TextChanged
-        m_Val_ViIntercept = New vu(My.Resources.UI_Strings.str_Vi_Intercept, 0, 0, DisplayBaseUnits, 100, Nothing)
+        m_Val_ViIntercept = New ParameterRow(My.Resources.UI_Strings.str_Vi_Intercept, 0, 0, DisplayBaseUnits, 100, Nothing)
         AddHandler m_Val_ViIntercept.TextChanged, AddressOf m_IdealVelocity_TextChanged
-        m_Val_VelocityParameter = New vu(My.Resources.UI_Strings.str_Velocity_Parameter, 0, 0, DisplayBaseUnits, 100, Nothing)
+        m_Val_VelocityParameter = New ParameterRow(My.Resources.UI_Strings.str_Velocity_Parameter, 0, 0, DisplayBaseUnits, 100, Nothing)
         AddHandler m_Val_VelocityParameter.TextChanged, AddressOf m_Density_TextChanged
 
         VI_Converter = New UUBase.Common.Math.Units.VelocityConverter(UUBase.Common.Math.Units.Velocity.Unit.Inches_per_Second,
@@ -134,13 +134,13 @@ Public Class VODParametersGrid
 
         ' Only the derived rows get a unit converter. The curve terms have none, so their Title
         ' has no unit suffix and Value always equals BaseValue.
-        m_Val_CriticalDiameter = New vu(My.Resources.UI_Strings.str_Critical_Diameter, 0, Double.NaN, DisplayBaseUnits, 0, Length_A) With {.IsReadOnly = True}
-        m_Val_CriticalVelocity = New vu(My.Resources.UI_Strings.str_Critical_Velocity, 0, Double.NaN, DisplayBaseUnits, 0, VI_Converter) With {.IsReadOnly = True}
-        m_Val_IdealDiameter = New vu(My.Resources.UI_Strings.str_Ideal_Diameter, 0, Double.NaN, DisplayBaseUnits, 0, Length_A) With {.IsReadOnly = True}
-        m_Val_IdealVelocity = New vu(My.Resources.UI_Strings.str_Ideal_Velocity, 0, Double.NaN, DisplayBaseUnits, 0, VI_Converter) With {.IsReadOnly = True}
-        m_Val_Density = New vu(My.Resources.UI_Strings.str_Density, 0, Double.NaN, DisplayBaseUnits, 0, DensityConverter) With {.IsReadOnly = True}
+        m_Val_CriticalDiameter = New ParameterRow(My.Resources.UI_Strings.str_Critical_Diameter, 0, Double.NaN, DisplayBaseUnits, 0, Length_A) With {.IsReadOnly = True}
+        m_Val_CriticalVelocity = New ParameterRow(My.Resources.UI_Strings.str_Critical_Velocity, 0, Double.NaN, DisplayBaseUnits, 0, VI_Converter) With {.IsReadOnly = True}
+        m_Val_IdealDiameter = New ParameterRow(My.Resources.UI_Strings.str_Ideal_Diameter, 0, Double.NaN, DisplayBaseUnits, 0, Length_A) With {.IsReadOnly = True}
+        m_Val_IdealVelocity = New ParameterRow(My.Resources.UI_Strings.str_Ideal_Velocity, 0, Double.NaN, DisplayBaseUnits, 0, VI_Converter) With {.IsReadOnly = True}
+        m_Val_Density = New ParameterRow(My.Resources.UI_Strings.str_Density, 0, Double.NaN, DisplayBaseUnits, 0, DensityConverter) With {.IsReadOnly = True}
 
-        m_Rows = New BindingList(Of vu)
+        m_Rows = New BindingList(Of ParameterRow)
 
         ' Rows appear in the order added: the five derived rows first, then the six curve terms.
         m_Rows.Add(m_Val_CriticalDiameter)
@@ -205,7 +205,7 @@ Public Class VODParametersGrid
             MyBase.DisplayBaseUnits = bValue
             ' Each row keeps its own flag, so the flag is pushed to every row to switch its Value
             ' and Title between base and target units.
-            For Each v As vu In m_Rows
+            For Each v As ParameterRow In m_Rows
                 v.DisplayBaseUnits = DisplayBaseUnits
             Next
         End Set
@@ -269,7 +269,7 @@ Public Class VODParametersGrid
     ''' <summary>
     ''' Rows are matched by reference to the bound item, not by equal values.
     ''' </summary>
-    Private Function FindCorrespondingGridRow(ByVal item As vu) As GridRow
+    Private Function FindCorrespondingGridRow(ByVal item As ParameterRow) As GridRow
         For Each el As GridElement In PrimaryGrid.Rows
             Dim GridR As GridRow = TryCast(el, GridRow)
             If GridR.DataItem Is item Then
@@ -279,7 +279,7 @@ Public Class VODParametersGrid
         Return Nothing
     End Function
 
-    Private Sub SetRowVisibility(ByVal item As vu, ByVal visibleStatus As Boolean)
+    Private Sub SetRowVisibility(ByVal item As ParameterRow, ByVal visibleStatus As Boolean)
         Dim gr As GridRow
         gr = FindCorrespondingGridRow(item)
         ' When the row is not found, for example before the data is bound, nothing changes. The
@@ -300,7 +300,7 @@ Public Class VODParametersGrid
     End Sub
 
     Private Sub ResetVODParameters()
-        Dim v As vu
+        Dim v As ParameterRow
         For Each v In m_Rows
             If v IsNot Nothing Then
                 v.ResetBaseValue()
@@ -314,7 +314,7 @@ Public Class VODParametersGrid
     End Sub
 
     Private Sub ResetBestFitValues()
-        Dim v As vu
+        Dim v As ParameterRow
         For Each v In m_Rows
             If v IsNot Nothing Then
                 v.ResetBestFitValue()
@@ -443,7 +443,7 @@ Public Class VODParametersGrid
         End If
     End Sub
 
-    Private Class vs
+    Private Class RowIncrementDoubleEditControl
         Inherits DevComponents.DotNetBar.SuperGrid.GridDoubleInputEditControl
         Public Sub New()
             MyBase.New()
@@ -461,7 +461,7 @@ Public Class VODParametersGrid
 
         Public Overrides Sub InitializeContext(ByVal cell As DevComponents.DotNetBar.SuperGrid.GridCell, ByVal style As DevComponents.DotNetBar.SuperGrid.Style.CellVisualStyle)
             MyBase.InitializeContext(cell, style)
-            Dim dati As vu = TryCast(cell.GridRow.DataItem, vu)
+            Dim dati As ParameterRow = TryCast(cell.GridRow.DataItem, ParameterRow)
             If dati IsNot Nothing Then
                 ' if we use a limited Increment for the curve value, we should set it here
                 Me.Increment = dati.Increment
@@ -470,7 +470,7 @@ Public Class VODParametersGrid
         End Sub
     End Class
 
-    Private Class vt
+    Private Class RowIncrementInPlaceDoubleInput
         Inherits CalteNor.InPlaceCellDoubleInputControl
 
         ''' <summary>
@@ -479,7 +479,7 @@ Public Class VODParametersGrid
         ''' </summary>
         Public Overrides Sub InitializeContext(ByVal Cell As DevComponents.DotNetBar.SuperGrid.GridCell, ByVal style As DevComponents.DotNetBar.SuperGrid.Style.CellVisualStyle)
             MyBase.InitializeContext(Cell, style)
-            Dim itm As vu = TryCast(Cell.GridRow.DataItem, vu)
+            Dim itm As ParameterRow = TryCast(Cell.GridRow.DataItem, ParameterRow)
             If itm IsNot Nothing Then
                 ' if we use a limited Increment for the curve value, we should set it here
                 Me.Increment = itm.Increment
@@ -520,7 +520,7 @@ Public Class VODParametersGrid
     ''' One grid row: a named value kept in base units, an optional best-fit value, and an optional
     ''' converter for the displayed unit. NaN marks a value that is not set.
     ''' </summary>
-    Private Class vu
+    Private Class ParameterRow
         Implements INotifyPropertyChanged
 
         Implements UUBase.Common.Math.Units.IUnitDisplay

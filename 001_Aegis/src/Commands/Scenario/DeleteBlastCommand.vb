@@ -11,11 +11,11 @@ Namespace Commands.Scenario
         ''' Per-charge snapshot: the charge, its sequence, its blast's index, and the prime time of
         ''' each of its priming points.
         ''' </summary>
-        Private Class t
-            Public bst As Charge
+        Private Class ChargeSnapshot
+            Public charge As Charge
             Public seq As Integer
             Public insertedindex As Integer
-            Public bstPrimingOffset As New Dictionary(Of PrimingPoint, Double)
+            Public primeTimes As New Dictionary(Of PrimingPoint, Double)
         End Class
 
         Public Enum Errors
@@ -37,7 +37,7 @@ Namespace Commands.Scenario
         ''' <summary>
         ''' Keyed by the blast's index in scenario.Blasts before any deletion.
         ''' </summary>
-        Private slotTDic As New Dictionary(Of Integer, Tuple(Of Blast, List(Of t)))
+        Private slotTDic As New Dictionary(Of Integer, Tuple(Of Blast, List(Of ChargeSnapshot)))
         Private blastsToDelete As IEnumerable(Of Blast)
 
 
@@ -55,19 +55,19 @@ Namespace Commands.Scenario
             ' and then 3 gives A..E.
             For Each inputval In slotTDic.Keys.OrderBy(Function(k) k).ToList()
                 Dim itm As Blast = slotTDic(inputval).Item1
-                Dim ts As List(Of t) = slotTDic(inputval).Item2
+                Dim ts As List(Of ChargeSnapshot) = slotTDic(inputval).Item2
 
-                For Each tmp As t In ts
-                    If tmp.bst Is Nothing = False Then
+                For Each tmp As ChargeSnapshot In ts
+                    If tmp.charge Is Nothing = False Then
                         ' BlastId is set to the saved list index.
-                        tmp.bst.BlastId = inputval
-                        tmp.bst.Sequence = tmp.seq
+                        tmp.charge.BlastId = inputval
+                        tmp.charge.Sequence = tmp.seq
 
-                        For Each p In tmp.bstPrimingOffset.Keys
+                        For Each p In tmp.primeTimes.Keys
                             ' Points moved to another charge since the snapshot keep their current
                             ' time.
-                            If p.Charge Is tmp.bst Then
-                                p.PrimeTime = tmp.bstPrimingOffset(p)
+                            If p.Charge Is tmp.charge Then
+                                p.PrimeTime = tmp.primeTimes(p)
                             End If
                         Next
                     End If
@@ -88,18 +88,18 @@ Namespace Commands.Scenario
                 Dim index As Integer = scenario.Blasts.IndexOf(bst)
 
                 If index > -1 Then
-                    Dim lst As New List(Of t)
+                    Dim lst As New List(Of ChargeSnapshot)
 
 
                     For Each charge In bst.Charges
-                        Dim tmp As New t
+                        Dim tmp As New ChargeSnapshot
                         ' save charge
-                        tmp.bst = charge
+                        tmp.charge = charge
                         tmp.seq = charge.Sequence
                         tmp.insertedindex = index
 
                         For Each p In charge.primingPoints
-                            tmp.bstPrimingOffset.Add(p, p.PrimeTime)
+                            tmp.primeTimes.Add(p, p.PrimeTime)
                         Next
 
                         lst.Add(tmp)
