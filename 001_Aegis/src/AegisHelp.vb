@@ -168,7 +168,7 @@ Public NotInheritable Class AegisHelp
 
     End Sub
 
-    Public Shared Sub ShowBreakTutorialHelpTopicByID(ByVal topic_id As TutorialTopicIds.rw)
+    Public Shared Sub ShowBreakTutorialHelpTopicByID(ByVal topic_id As TutorialTopicIds.BreakTutorialTopic)
 
         Dim strTopicID As String
         Dim intTopicID As Integer

@@ -7,7 +7,7 @@ Public Module TutorialTopicIds
     ''' Every value is set explicitly, so member order follows the contents headings in the
     ''' comments, not numeric order, and moving a member never changes its id.
     ''' </summary>
-    Public Enum rw
+    Public Enum BreakTutorialTopic
         '//<af> Include into Help only any User Guide or any Lansaren/Decoupling Calculator which does not have any external dependency.
         '//<bt>Table of Contents</bt>
         '//<bt>Break Analysis</bt>
