@@ -37,17 +37,9 @@ Namespace My.Resources
             End Get
             Set
                 resourceCulture = value
-                ajh = value
             End Set
         End Property
 
-        ' The pieces that look up their images through axee read this module's ResourceManager.
-        Private ReadOnly Property axee() As Global.System.Resources.ResourceManager
-            Get
-                Return ResourceManager
-            End Get
-        End Property
-        
         '''<summary>
         '''  Looks up a localized resource of type System.Drawing.Bitmap.
         '''</summary>

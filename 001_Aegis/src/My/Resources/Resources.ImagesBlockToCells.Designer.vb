@@ -7,7 +7,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property block_model_evaluation_48x48() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("block_model_evaluation_48x48", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("block_model_evaluation_48x48", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -16,7 +16,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property block_model_evaluation_key_48x48() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("block_model_evaluation_key_48x48", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("block_model_evaluation_key_48x48", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -25,7 +25,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property block_model_import_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("block_model_import_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("block_model_import_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -34,7 +34,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property block_model_import_48x48() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("block_model_import_48x48", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("block_model_import_48x48", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -43,7 +43,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property block_model_import_key_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("block_model_import_key_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("block_model_import_key_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -52,7 +52,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property block_model_mesh_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("block_model_mesh_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("block_model_mesh_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -61,7 +61,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property block_model_mesh_64x64() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("block_model_mesh_64x64", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("block_model_mesh_64x64", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -70,7 +70,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property Borrow_Licenses_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("Borrow_Licenses_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("Borrow_Licenses_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -79,7 +79,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property Borrow_Licenses_key_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("Borrow_Licenses_key_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("Borrow_Licenses_key_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -88,7 +88,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property boundary_define_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("boundary_define_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("boundary_define_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -97,7 +97,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property Break_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("Break_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("Break_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -106,7 +106,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property Break_40x40() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("Break_40x40", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("Break_40x40", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -115,7 +115,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property Break_48x48() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("Break_48x48", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("Break_48x48", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -124,7 +124,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property Break_48x481() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("Break_48x481", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("Break_48x481", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -133,7 +133,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property Break_48x482() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("Break_48x482", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("Break_48x482", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -142,7 +142,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property Break_54x54() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("Break_54x54", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("Break_54x54", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -151,7 +151,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property break_project_key_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("break_project_key_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("break_project_key_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -160,7 +160,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property break_radius_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("break_radius_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("break_radius_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -169,7 +169,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property break_study_change_explosive_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("break_study_change_explosive_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("break_study_change_explosive_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -178,7 +178,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property break_study_design_new_pattern_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("break_study_design_new_pattern_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("break_study_design_new_pattern_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -187,7 +187,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property break_study_design_pattern_64x64() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("break_study_design_pattern_64x64", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("break_study_design_pattern_64x64", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -196,7 +196,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property break_study_design_pattern_for_new_explosive_64x64() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("break_study_design_pattern_for_new_explosive_64x64", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("break_study_design_pattern_for_new_explosive_64x64", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -205,7 +205,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property break_study_new_explosive_32x32b() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("break_study_new_explosive_32x32b", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("break_study_new_explosive_32x32b", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -214,7 +214,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property break_study_new_pattern_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("break_study_new_pattern_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("break_study_new_pattern_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -223,7 +223,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property break_workbook_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("break_workbook_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("break_workbook_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -232,7 +232,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property break_workbook_48x48() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("break_workbook_48x48", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("break_workbook_48x48", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -241,7 +241,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property break_workbook_key_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("break_workbook_key_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("break_workbook_key_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -250,7 +250,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property break_workbook_locked_48x48() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("break_workbook_locked_48x48", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("break_workbook_locked_48x48", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -259,7 +259,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property BreakProject() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("BreakProject", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("BreakProject", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -268,7 +268,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property BreakProject1() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("BreakProject1", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("BreakProject1", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -277,7 +277,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property burden_distance_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("burden_distance_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("burden_distance_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -286,7 +286,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property calc_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("calc_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("calc_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -295,7 +295,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property calc_40x40() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("calc_40x40", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("calc_40x40", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -304,7 +304,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property calc_loglog_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("calc_loglog_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("calc_loglog_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -313,7 +313,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property calc_small_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("calc_small_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("calc_small_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -322,7 +322,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property calc_value_using_grid_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("calc_value_using_grid_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("calc_value_using_grid_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -331,7 +331,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property calc_value_using_grid_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("calc_value_using_grid_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("calc_value_using_grid_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -340,7 +340,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property calculator_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("calculator_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("calculator_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -349,7 +349,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property calculator_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("calculator_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("calculator_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -358,7 +358,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property calculator_workbook_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("calculator_workbook_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("calculator_workbook_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -367,7 +367,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property calculator_workbook_48x48() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("calculator_workbook_48x48", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("calculator_workbook_48x48", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -376,7 +376,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property calculator_workbook_locked_48x48() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("calculator_workbook_locked_48x48", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("calculator_workbook_locked_48x48", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -385,7 +385,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property calculator_workbook_open_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("calculator_workbook_open_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("calculator_workbook_open_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -394,7 +394,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property calculator_workbook_open_48x48() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("calculator_workbook_open_48x48", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("calculator_workbook_open_48x48", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -403,7 +403,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property calendar_64x64() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("calendar_64x64", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("calendar_64x64", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -412,7 +412,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property calendar_selection_day() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("calendar_selection_day", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("calendar_selection_day", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -421,7 +421,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cell_erase_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cell_erase_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cell_erase_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -430,7 +430,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_column_delete_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_column_delete_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_column_delete_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -439,7 +439,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_column_delete_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_column_delete_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_column_delete_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -448,7 +448,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_column_erase_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_column_erase_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_column_erase_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -457,7 +457,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_column_hide_40x40() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_column_hide_40x40", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_column_hide_40x40", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -466,7 +466,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_column_insert_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_column_insert_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_column_insert_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -475,7 +475,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_column_insert_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_column_insert_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_column_insert_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -484,7 +484,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_column_left_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_column_left_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_column_left_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -493,7 +493,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_column_left_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_column_left_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_column_left_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -502,7 +502,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_column_right_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_column_right_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_column_right_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -511,7 +511,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_column_right_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_column_right_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_column_right_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -520,7 +520,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_erase_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_erase_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_erase_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -529,7 +529,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_erase_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_erase_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_erase_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -538,7 +538,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_erase_disabled_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_erase_disabled_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_erase_disabled_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -547,7 +547,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_highlight_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_highlight_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_highlight_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -556,7 +556,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_item_hide_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_item_hide_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_item_hide_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -565,7 +565,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_add_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_row_add_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_row_add_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -574,7 +574,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_add_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_row_add_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_row_add_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -583,7 +583,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_clear_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_row_clear_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_row_clear_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -592,7 +592,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_delete_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_row_delete_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_row_delete_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -601,7 +601,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_delete_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_row_delete_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_row_delete_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -610,7 +610,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_delete_cost_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_row_delete_cost_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_row_delete_cost_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -619,7 +619,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_down_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_row_down_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_row_down_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -628,7 +628,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_down_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_row_down_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_row_down_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -637,7 +637,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_duplicate8_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_row_duplicate8_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_row_duplicate8_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -646,7 +646,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_error_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_row_error_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_row_error_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -655,7 +655,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_error_24x24() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_row_error_24x24", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_row_error_24x24", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -664,7 +664,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_group_24x24() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_row_group_24x24", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_row_group_24x24", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -673,7 +673,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_hide_40x40() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_row_hide_40x40", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_row_hide_40x40", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -682,7 +682,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_insert_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_row_insert_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_row_insert_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -691,7 +691,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_insert_32x32() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_row_insert_32x32", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_row_insert_32x32", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -700,7 +700,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_new_cost() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_row_new_cost", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_row_new_cost", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 
@@ -709,7 +709,7 @@ Partial Friend Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_new_from_list_16x16() As Global.System.Drawing.Bitmap
         Get
-            Return CType(ResourceManager.GetObject("cells_row_new_from_list_16x16", ajh), Global.System.Drawing.Bitmap)
+            Return CType(ResourceManager.GetObject("cells_row_new_from_list_16x16", resourceCulture), Global.System.Drawing.Bitmap)
         End Get
     End Property
 End Module

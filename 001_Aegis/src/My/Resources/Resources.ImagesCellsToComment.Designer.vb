@@ -10,7 +10,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_new_from_project_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(632), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(632), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -20,7 +20,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_remove_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(636), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(636), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -30,7 +30,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_up_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(640), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(640), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -40,7 +40,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_up_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(644), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(644), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -50,7 +50,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_warning_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(648), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(648), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -60,7 +60,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property cells_row_warning_24x24() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(652), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(652), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -70,7 +70,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property character_bold_small_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(656), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(656), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -80,7 +80,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property character_italic_small_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(660), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(660), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -90,7 +90,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property character_strikethrough_small_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(664), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(664), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -100,7 +100,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property character_underline_small_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(668), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(668), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -110,7 +110,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property charge_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(672), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(672), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -120,7 +120,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property charge_cut_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(676), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(676), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -130,7 +130,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property charge_delete_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(680), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(680), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -140,7 +140,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property charge_grid2_48x48() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(684), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(684), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -150,7 +150,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property charge_new_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(688), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(688), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -160,7 +160,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property charge_properties_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(692), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(692), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -170,7 +170,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property charge_refresh_16x15() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(696), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(696), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -180,7 +180,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property charge_select_16x15() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(700), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(700), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -190,7 +190,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property chart_copy_loglog_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(704), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(704), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -200,7 +200,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property chart_hyperbolic_20x20() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(708), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(708), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -210,7 +210,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property chart_print_loglog_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(712), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(712), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -220,7 +220,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property chart_reflection_20x20() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(716), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(716), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -230,7 +230,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property Chart16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(720), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(720), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -240,7 +240,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property charts_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(724), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(724), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -250,7 +250,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property charts_line_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(728), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(728), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -260,7 +260,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property check_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(732), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(732), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -270,7 +270,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property check_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(736), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(736), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -280,7 +280,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property checkbox_checked_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(740), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(740), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -290,7 +290,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property checkbox_unchecked_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(744), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(744), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -300,7 +300,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property checkmark_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(748), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(748), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -310,7 +310,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property checkmark_20x20() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(752), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(752), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -320,7 +320,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property checkmark_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(756), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(756), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -330,7 +330,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property circle_1_number_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(760), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(760), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -340,7 +340,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property circle_1_number_disabled_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(764), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(764), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -350,7 +350,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property circle_2_number_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(768), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(768), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -360,7 +360,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property circle_2_number_disabled_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(772), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(772), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -370,7 +370,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property circle_3_number_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(776), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(776), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -380,7 +380,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property circle_3_number_disabled_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(780), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(780), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -390,7 +390,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property circle_4_number_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(784), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(784), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -400,7 +400,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property circle_4_number_disabled_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(788), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(788), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -410,7 +410,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property circle_5_number_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(792), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(792), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -420,7 +420,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property circle_5_number_disabled_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(796), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(796), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -430,7 +430,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property circle_6_number_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(800), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(800), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -440,7 +440,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property circle_6_number_disabled_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(804), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(804), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -450,7 +450,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property Clean() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(808), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(808), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -460,7 +460,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property Clean_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(812), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(812), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -470,7 +470,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_copy() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(816), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(816), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -480,7 +480,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_copy_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(820), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(820), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -490,7 +490,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_copy_csv_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(824), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(824), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -500,7 +500,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_copy_csv_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(828), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(828), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -510,7 +510,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_copy_data_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(832), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(832), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -520,7 +520,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_copy_link_24x24() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(836), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(836), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -530,7 +530,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_copy_ringplane_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(840), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(840), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -540,7 +540,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_copy_ringplane_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(844), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(844), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -550,7 +550,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_copy_table_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(848), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(848), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -560,7 +560,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_copy_tsv_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(852), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(852), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -570,7 +570,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_csv_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(856), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(856), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -580,7 +580,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_cut() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(860), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(860), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -590,7 +590,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_cut_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(864), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(864), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -600,7 +600,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_cut_disabled_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(868), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(868), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -610,7 +610,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_excel_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(872), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(872), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -620,7 +620,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_key_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(876), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(876), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -630,7 +630,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_paste_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(880), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(880), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -640,7 +640,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_paste_20x20() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(884), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(884), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -650,7 +650,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_paste_24x24() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(888), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(888), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -660,7 +660,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_paste_32x23() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(892), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(892), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -670,7 +670,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_paste_40x40() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(896), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(896), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -680,7 +680,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_paste_48x48() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(900), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(900), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -690,7 +690,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_paste_64x46() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(904), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(904), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -700,7 +700,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_paste_disabled_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(908), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(908), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -710,7 +710,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property clipboard_paste_multipage_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(912), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(912), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -720,7 +720,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property close_window_24x24() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(916), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(916), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -730,7 +730,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property close_window_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(920), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(920), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -740,7 +740,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property CNRS_NewStope_48x48() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(924), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(924), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -750,7 +750,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property CNRS_Offset_48x48() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(928), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(928), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -760,7 +760,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property color_swatch_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(932), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(932), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -770,7 +770,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property color_swatch_20x20() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(936), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(936), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -780,7 +780,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property color_swatch_48x48() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(940), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(940), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -790,7 +790,7 @@ Partial Module Resources
     '''</summary>
     Friend ReadOnly Property comment_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject(k.agb.awqd(944), ajh)
+            Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(944), resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property

@@ -10,14 +10,12 @@ Namespace My.Resources
     '''</summary>
     Partial Friend Module Resources
         
-        Private ajh As Global.System.Globalization.CultureInfo
-        
         '''<summary>
         '''  Looks up a localized resource of type System.Drawing.Bitmap.
         '''</summary>
         Friend ReadOnly Property primer_select_16x15() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("primer_select_16x15", ajh)
+                Dim obj As Object = ResourceManager.GetObject("primer_select_16x15", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -27,7 +25,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property primer_small_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("primer_small_16x16", ajh)
+                Dim obj As Object = ResourceManager.GetObject("primer_small_16x16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -37,7 +35,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property primers_48x48() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("primers_48x48", ajh)
+                Dim obj As Object = ResourceManager.GetObject("primers_48x48", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -47,7 +45,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property primers_add_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("primers_add_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("primers_add_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -57,7 +55,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property primers_add_48x48() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("primers_add_48x48", ajh)
+                Dim obj As Object = ResourceManager.GetObject("primers_add_48x48", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -67,7 +65,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property primers_info_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("primers_info_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("primers_info_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -77,7 +75,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property primers_key_48x48() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("primers_key_48x48", ajh)
+                Dim obj As Object = ResourceManager.GetObject("primers_key_48x48", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -87,7 +85,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property print_24x24() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("print_24x24", ajh)
+                Dim obj As Object = ResourceManager.GetObject("print_24x24", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -97,7 +95,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property print_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("print_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("print_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -107,7 +105,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property print_48x48() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("print_48x48", ajh)
+                Dim obj As Object = ResourceManager.GetObject("print_48x48", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -117,7 +115,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property print_chart_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("print_chart_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("print_chart_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -127,7 +125,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property print_preview_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("print_preview_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("print_preview_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -137,7 +135,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property Project_48x48() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("Project_48x48", ajh)
+                Dim obj As Object = ResourceManager.GetObject("Project_48x48", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -147,7 +145,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property project_modules_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("project_modules_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("project_modules_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -157,7 +155,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property project_new_1_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("project_new_1_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("project_new_1_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -167,7 +165,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property project_new_24x24() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("project_new_24x24", ajh)
+                Dim obj As Object = ResourceManager.GetObject("project_new_24x24", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -177,7 +175,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property project_new_24x241() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("project_new_24x241", ajh)
+                Dim obj As Object = ResourceManager.GetObject("project_new_24x241", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -187,7 +185,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property project_new_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("project_new_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("project_new_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -197,7 +195,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property project_new_48x48() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("project_new_48x48", ajh)
+                Dim obj As Object = ResourceManager.GetObject("project_new_48x48", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -207,7 +205,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property project_new_key_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("project_new_key_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("project_new_key_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -217,14 +215,14 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property project_new_lock_24x24() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("project_new_lock_24x24", ajh)
+                Dim obj As Object = ResourceManager.GetObject("project_new_lock_24x24", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
         
         Friend ReadOnly Property project_new_lock_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("project_new_lock_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("project_new_lock_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -234,7 +232,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property project_new_lock_48x48() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("project_new_lock_48x48", ajh)
+                Dim obj As Object = ResourceManager.GetObject("project_new_lock_48x48", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -244,7 +242,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property project_new_lock_image1() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("project_new_lock_image1", ajh)
+                Dim obj As Object = ResourceManager.GetObject("project_new_lock_image1", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -254,7 +252,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property project_new_lock_image2() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("project_new_lock_image2", ajh)
+                Dim obj As Object = ResourceManager.GetObject("project_new_lock_image2", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -264,7 +262,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property project_open_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("project_open_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("project_open_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -274,7 +272,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property project_open_key_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("project_open_key_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("project_open_key_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -284,7 +282,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property project_properties_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("project_properties_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("project_properties_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -294,7 +292,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property project_table_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("project_table_16x16", ajh)
+                Dim obj As Object = ResourceManager.GetObject("project_table_16x16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -304,7 +302,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property Project7() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("Project7", ajh)
+                Dim obj As Object = ResourceManager.GetObject("Project7", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -314,7 +312,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property radial_to_rectilinear_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("radial_to_rectilinear_16x16", ajh)
+                Dim obj As Object = ResourceManager.GetObject("radial_to_rectilinear_16x16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -324,7 +322,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property ratio_view_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("ratio_view_16x16", ajh)
+                Dim obj As Object = ResourceManager.GetObject("ratio_view_16x16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -334,7 +332,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property ratio_view_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("ratio_view_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("ratio_view_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -344,7 +342,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property readonlyAegis_close_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("readonlyAegis_close_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("readonlyAegis_close_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -354,7 +352,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property recharge_new_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("recharge_new_16x16", ajh)
+                Dim obj As Object = ResourceManager.GetObject("recharge_new_16x16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -364,7 +362,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property rectalinear_break_110x150() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("rectalinear_break_110x150", ajh)
+                Dim obj As Object = ResourceManager.GetObject("rectalinear_break_110x150", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -374,7 +372,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property rectalinear_break_conversion_320x150() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("rectalinear_break_conversion_320x150", ajh)
+                Dim obj As Object = ResourceManager.GetObject("rectalinear_break_conversion_320x150", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -384,7 +382,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property rectangle_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("rectangle_16x16", ajh)
+                Dim obj As Object = ResourceManager.GetObject("rectangle_16x16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -394,7 +392,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property rectilinear_to_radial_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("rectilinear_to_radial_16x16", ajh)
+                Dim obj As Object = ResourceManager.GetObject("rectilinear_to_radial_16x16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -404,7 +402,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property redo_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("redo_16x16", ajh)
+                Dim obj As Object = ResourceManager.GetObject("redo_16x16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -414,7 +412,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property redo_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("redo_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("redo_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -424,7 +422,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property redrill_new_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("redrill_new_16x16", ajh)
+                Dim obj As Object = ResourceManager.GetObject("redrill_new_16x16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -434,7 +432,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property redrill_new_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("redrill_new_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("redrill_new_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -444,7 +442,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property redrill_new_key_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("redrill_new_key_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("redrill_new_key_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -454,7 +452,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property reference_line_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("reference_line_16x16", ajh)
+                Dim obj As Object = ResourceManager.GetObject("reference_line_16x16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -464,7 +462,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property reference_line_48x48() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("reference_line_48x48", ajh)
+                Dim obj As Object = ResourceManager.GetObject("reference_line_48x48", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -474,7 +472,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property Reflection_20x20() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("Reflection_20x20", ajh)
+                Dim obj As Object = ResourceManager.GetObject("Reflection_20x20", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -484,7 +482,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property reflection_48x48() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("reflection_48x48", ajh)
+                Dim obj As Object = ResourceManager.GetObject("reflection_48x48", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -494,7 +492,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property reflection_calculator_48x48() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("reflection_calculator_48x48", ajh)
+                Dim obj As Object = ResourceManager.GetObject("reflection_calculator_48x48", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -504,7 +502,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property reflection_stepwise_process_48x48() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("reflection_stepwise_process_48x48", ajh)
+                Dim obj As Object = ResourceManager.GetObject("reflection_stepwise_process_48x48", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -514,7 +512,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property refresh_update() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("refresh_update", ajh)
+                Dim obj As Object = ResourceManager.GetObject("refresh_update", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -524,7 +522,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property refresh_update_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("refresh_update_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("refresh_update_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -534,7 +532,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property release_notes_48x48() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("release_notes_48x48", ajh)
+                Dim obj As Object = ResourceManager.GetObject("release_notes_48x48", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -544,7 +542,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property reload_new_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("reload_new_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("reload_new_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -554,7 +552,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property reload_new_key_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("reload_new_key_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("reload_new_key_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -564,7 +562,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property reload_rotate_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("reload_rotate_16x16", ajh)
+                Dim obj As Object = ResourceManager.GetObject("reload_rotate_16x16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -574,7 +572,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property reload_rotate_24x24() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("reload_rotate_24x24", ajh)
+                Dim obj As Object = ResourceManager.GetObject("reload_rotate_24x24", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -584,7 +582,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property remove_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("remove_16x16", ajh)
+                Dim obj As Object = ResourceManager.GetObject("remove_16x16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -594,7 +592,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property remove_24x24() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("remove_24x24", ajh)
+                Dim obj As Object = ResourceManager.GetObject("remove_24x24", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -604,7 +602,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property remove_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("remove_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("remove_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -614,7 +612,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property remove_48x48() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("remove_48x48", ajh)
+                Dim obj As Object = ResourceManager.GetObject("remove_48x48", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -624,7 +622,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property rename_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("rename_16x16", ajh)
+                Dim obj As Object = ResourceManager.GetObject("rename_16x16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -634,7 +632,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property report_items_blast_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("report_items_blast_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("report_items_blast_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -644,7 +642,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property report_items_project_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("report_items_project_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("report_items_project_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -654,7 +652,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property report_items_ring_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("report_items_ring_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("report_items_ring_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -664,7 +662,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property report_items_ringset_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("report_items_ringset_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("report_items_ringset_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -674,7 +672,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property report_items_scenario_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("report_items_scenario_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("report_items_scenario_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -684,7 +682,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property report_items_shapes_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("report_items_shapes_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("report_items_shapes_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -694,7 +692,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property report_items_slot_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("report_items_slot_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("report_items_slot_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -704,7 +702,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property report_new_48x48() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("report_new_48x48", ajh)
+                Dim obj As Object = ResourceManager.GetObject("report_new_48x48", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -714,7 +712,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property report_open_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("report_open_16x16", ajh)
+                Dim obj As Object = ResourceManager.GetObject("report_open_16x16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -724,7 +722,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property report_open_add_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("report_open_add_16x16", ajh)
+                Dim obj As Object = ResourceManager.GetObject("report_open_add_16x16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -734,7 +732,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property report_open_blast_template_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("report_open_blast_template_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("report_open_blast_template_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -744,7 +742,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property report_open_blast_template_key_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("report_open_blast_template_key_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("report_open_blast_template_key_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -754,7 +752,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property report_open_ring_template_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("report_open_ring_template_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("report_open_ring_template_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -764,7 +762,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property report_open_ring_template_key_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("report_open_ring_template_key_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("report_open_ring_template_key_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -774,7 +772,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property report_open_scenario_template_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("report_open_scenario_template_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("report_open_scenario_template_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -784,7 +782,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property report_open_scenario_template_key_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("report_open_scenario_template_key_32x32", ajh)
+                Dim obj As Object = ResourceManager.GetObject("report_open_scenario_template_key_32x32", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -794,7 +792,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property reprime_new_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject("reprime_new_16x16", ajh)
+                Dim obj As Object = ResourceManager.GetObject("reprime_new_16x16", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property

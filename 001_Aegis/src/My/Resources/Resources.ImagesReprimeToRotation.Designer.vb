@@ -8,7 +8,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property reprime_new_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3160), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3160), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -18,7 +18,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property reprime_new_key_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3164), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3164), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -28,7 +28,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property reset_48x48 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3168), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3168), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -38,7 +38,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property reset_empty_48x48 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3172), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3172), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -48,7 +48,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property restore_tabs_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3176), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3176), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -58,7 +58,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property Return_Licenses_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3180), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3180), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -68,7 +68,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property Return_Licenses_key_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3184), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3184), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -78,7 +78,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property Ribbon_Blast_Isosurface_1_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3188), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3188), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -88,7 +88,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property Ribbon_Blast_Isosurface_1_key_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3192), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3192), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -98,7 +98,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property Ribbon_Main_Wireframes_Conact_40x40 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3196), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3196), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -108,7 +108,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property Ribbon_Main_Wireframes_SlotPosition_40x40 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3200), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3200), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -118,7 +118,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property Ribbon_Main_Wireframes_Stope_40x40 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3204), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3204), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -128,7 +128,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property Ribbon_Main_Wireframes_Void_40x40 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3208), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3208), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -138,7 +138,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property Ribbon_Resources_Fragmentation_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3212), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3212), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -148,7 +148,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ribbon_title_for_chinese16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3216), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3216), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -158,7 +158,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property Ribbon_Wireframe_Extrude_48x48 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3220), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3220), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -168,7 +168,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property Ribbon_Wireframe_Extrude_key_48x48 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3224), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3224), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -178,7 +178,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property Ribbon_Wireframe_Select_Ore_48x48 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3228), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3228), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -188,7 +188,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property Ribbon_Wireframe_Select_Ore_key_48x48 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3232), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3232), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -198,7 +198,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property Ribbon_Wireframe_Select_Stope_48x48 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3236), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3236), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -208,7 +208,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property Ribbon_Wireframe_Select_Stope_key_48x48 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3240), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3240), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -218,7 +218,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property Ribbon_Wireframe_Select_Void_48x48 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3244), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3244), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -228,7 +228,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property Ribbon_Wireframe_Select_Void_key_48x48 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3248), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3248), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -238,7 +238,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ring_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3252), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3252), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -248,7 +248,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ring_48x48 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3256), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3256), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -258,7 +258,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ring_add_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3260), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3260), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -268,7 +268,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ring_add_left_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3264), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3264), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -278,7 +278,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ring_add_right_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3268), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3268), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -288,7 +288,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ring_adjacent_holes_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3272), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3272), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -298,7 +298,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ring_blast_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3276), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3276), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -308,7 +308,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ring_collection_closed_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3280), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3280), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -318,7 +318,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ring_collection_open_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3284), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3284), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -328,7 +328,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ring_costs_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3288), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3288), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -338,7 +338,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ring_delete_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3292), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3292), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -348,7 +348,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ring_delete_key_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3296), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3296), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -358,7 +358,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ring_information_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3300), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3300), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -368,7 +368,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ring_locked_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3304), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3304), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -378,7 +378,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ring_manual_changes_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3308), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3308), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -388,7 +388,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ring_rename_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3312), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3312), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -398,7 +398,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ring_rename_key_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3316), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3316), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -408,7 +408,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ring_table_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3320), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3320), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -418,7 +418,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ring_upholes_48x48 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3324), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3324), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -428,7 +428,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ring_view_item2_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3328), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3328), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -438,7 +438,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ring_warning_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3332), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3332), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -448,7 +448,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property rings_delete_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3336), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3336), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -458,7 +458,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property rings_move_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3340), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3340), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -468,7 +468,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property rings_rename_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3344), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3344), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -478,7 +478,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property rings_rename_key_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3348), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3348), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -488,7 +488,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ringset_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3352), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3352), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -498,7 +498,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ringset_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3356), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3356), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -508,7 +508,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ringset_adjacent_rings_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3360), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3360), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -518,7 +518,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ringset_costs_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3364), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3364), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -528,7 +528,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ringset_delete_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3368), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3368), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -538,7 +538,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ringset_delete_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3372), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3372), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -548,7 +548,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ringset_delete_key_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3376), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3376), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -558,7 +558,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ringset_information_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3380), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3380), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -568,7 +568,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ringset_lock_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3384), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3384), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -578,7 +578,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ringset_lock_key_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3388), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3388), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -588,7 +588,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ringset_new_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3392), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3392), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -598,7 +598,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ringset_new_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3396), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3396), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -608,7 +608,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ringset_new_key_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3400), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3400), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -618,7 +618,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ringset_settings_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3404), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3404), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -628,7 +628,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ringset_table_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3408), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3408), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -638,7 +638,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property ringset2_48x48 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3412), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3412), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -648,7 +648,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property rock_database_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3416), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3416), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -658,7 +658,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property rock_database_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3420), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3420), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -668,7 +668,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property rock_database_48x48 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3424), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3424), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -678,7 +678,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property rock_database_add_20x20 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3428), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3428), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -688,7 +688,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property rock_database_add_48x48 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3432), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3432), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -698,7 +698,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property rock_database_key_48x48 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3436), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3436), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -708,7 +708,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property rock_database_open_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3440), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3440), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -718,7 +718,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property rock_database_open_2_32x32 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3444), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3444), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -728,7 +728,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property rotate_ccw_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3448), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3448), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -738,7 +738,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property rotate_cw_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3452), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3452), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -748,7 +748,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property rotation_convention_16x16 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3456), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3456), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -758,7 +758,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property rotation_convention_down As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3460), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3460), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -768,7 +768,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property rotation_convention_up As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3464), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3464), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
@@ -778,7 +778,7 @@ Namespace My.Resources
         '</summary>
         Friend ReadOnly Property rotation_convention2 As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3468), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3468), resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property

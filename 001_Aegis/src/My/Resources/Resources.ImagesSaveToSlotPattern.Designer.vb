@@ -13,7 +13,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property save_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3472), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3472), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -23,7 +23,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property save_24x24() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3476), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3476), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -33,7 +33,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property save_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3480), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3480), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -43,7 +43,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property save_48x48() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3484), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3484), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -53,7 +53,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property save_a_copy_24x24() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3488), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3488), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -63,7 +63,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property save_a_copy_key_24x24() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3492), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3492), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -73,7 +73,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property save_all_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3496), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3496), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -83,7 +83,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property save_as_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3500), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3500), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -93,7 +93,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property save_as_24x24() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3504), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3504), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -103,7 +103,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property save_as_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3508), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3508), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -113,7 +113,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property save_as_key_24x24() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3512), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3512), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -123,7 +123,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property save_as_older_24x24() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3516), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3516), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -133,7 +133,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property Save_key_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3520), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3520), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -143,7 +143,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property save_key_24x24() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3524), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3524), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -153,7 +153,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property SaveDatabase_48x48() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3528), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3528), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -163,7 +163,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property Scaled_Distance() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3532), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3532), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -173,7 +173,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property scales_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3536), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3536), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -183,7 +183,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property scales_new_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3540), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3540), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -193,7 +193,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property scenario_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3544), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3544), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -203,7 +203,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property scenario_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3548), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3548), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -213,7 +213,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property scenario_48x48() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3552), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3552), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -223,7 +223,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property scenario_clone_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3556), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3556), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -233,7 +233,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property scenario_clone_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3560), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3560), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -243,7 +243,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property scenario_clone_key_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3564), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3564), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -253,7 +253,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property scenario_costs_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3568), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3568), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -263,7 +263,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property scenario_delete_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3572), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3572), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -273,7 +273,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property scenario_delete_key_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3576), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3576), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -283,7 +283,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property scenario_import_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3580), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3580), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -293,7 +293,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property scenario_import_key_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3584), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3584), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -303,7 +303,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property scenario_new_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3588), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3588), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -313,7 +313,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property scenario_new_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3592), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3592), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -323,7 +323,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property scenario_new_48x48() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3596), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3596), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -333,7 +333,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property scenario_new_key_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3600), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3600), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -343,7 +343,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property scenario_properties_table_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3604), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3604), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -353,7 +353,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property security_lock_dark_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3608), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3608), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -363,7 +363,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property security_lock_gold_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3612), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3612), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -373,7 +373,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property security_lock_gray_9x12() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3616), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3616), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -383,7 +383,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property security_lock_overlay_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3620), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3620), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -393,7 +393,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property security_unlock_gold_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3624), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3624), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -403,7 +403,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property Seismic_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3628), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3628), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -413,7 +413,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property Seismic_48x48() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3632), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3632), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -423,7 +423,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property Seismographs() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3636), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3636), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -433,7 +433,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property Seismographs_256x256() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3640), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3640), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -443,7 +443,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property select_all_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3644), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3644), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -453,7 +453,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property select_invert_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3648), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3648), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -463,7 +463,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property select_none_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3652), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3652), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -473,7 +473,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property Sequence_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3656), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3656), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -483,7 +483,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property Sequence_holes_48x48() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3660), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3660), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -493,7 +493,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property sequence_show_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3664), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3664), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -503,7 +503,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property Sequence_show_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3668), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3668), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -513,7 +513,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property settings_options_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3672), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3672), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -523,7 +523,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property settings_options_24x24() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3676), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3676), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -533,7 +533,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property settings_options_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3680), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3680), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -543,7 +543,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property settings_options_40x40() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3684), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3684), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -553,7 +553,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property settings_options_key_40x40() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3688), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3688), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -563,7 +563,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property sheet_cross_reference_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3692), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3692), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -573,7 +573,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property sheet_cross_reference_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3696), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3696), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -583,7 +583,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property sheet_new_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3700), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3700), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -593,7 +593,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property sheet_new_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3704), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3704), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -603,7 +603,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property sheets_close_all_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3708), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3708), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -613,7 +613,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property shield_blue_contour_key() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3712), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3712), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -623,7 +623,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property show_guides_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3716), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3716), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -633,7 +633,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property show_guides_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3720), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3720), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -643,7 +643,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property slot_cost_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3724), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3724), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -653,7 +653,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property slot_deck_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3728), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3728), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -663,7 +663,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property slot_deck_delete_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3732), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3732), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -673,7 +673,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property slot_pattern_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3736), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3736), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -683,7 +683,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property slot_pattern_48x48() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3740), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3740), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -693,7 +693,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property slot_pattern_add_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3744), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3744), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -703,7 +703,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property slot_pattern_add_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3748), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3748), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -713,7 +713,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property slot_pattern_add_key_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3752), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3752), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -723,7 +723,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property slot_pattern_delete_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3756), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3756), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -733,7 +733,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property slot_pattern_edit_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3760), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3760), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -743,7 +743,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property slot_pattern_new_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3764), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3764), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -753,7 +753,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property slot_pattern_parameters_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3768), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3768), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -763,7 +763,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property slot_pattern_parameters_key_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3772), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3772), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -773,7 +773,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property slot_pattern_remove_16x16() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3776), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3776), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -783,7 +783,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property slot_pattern_remove_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3780), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3780), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
@@ -793,7 +793,7 @@ Namespace My.Resources
         '''</summary>
         Friend ReadOnly Property slot_pattern_remove_key_32x32() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = axee.GetObject(k.agb.awqd(3784), ajh)
+                Dim obj As Object = ResourceManager.GetObject(k.agb.awqd(3784), resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property

@@ -12,7 +12,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property user_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("user_32x32", ajh)
+            Dim obj As Object = ResourceManager.GetObject("user_32x32", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -22,7 +22,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property user_id() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("user_id", ajh)
+            Dim obj As Object = ResourceManager.GetObject("user_id", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -32,7 +32,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property values_erase_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("values_erase_32x32", ajh)
+            Dim obj As Object = ResourceManager.GetObject("values_erase_32x32", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -42,7 +42,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property view_1_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("view_1_16x16", ajh)
+            Dim obj As Object = ResourceManager.GetObject("view_1_16x16", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -52,7 +52,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property view_1_48x48() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("view_1_48x48", ajh)
+            Dim obj As Object = ResourceManager.GetObject("view_1_48x48", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -62,7 +62,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property view_2_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("view_2_16x16", ajh)
+            Dim obj As Object = ResourceManager.GetObject("view_2_16x16", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -72,7 +72,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property view_2_48x48() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("view_2_48x48", ajh)
+            Dim obj As Object = ResourceManager.GetObject("view_2_48x48", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -82,7 +82,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property view_3_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("view_3_16x16", ajh)
+            Dim obj As Object = ResourceManager.GetObject("view_3_16x16", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -92,7 +92,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property view_3_48x48() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("view_3_48x48", ajh)
+            Dim obj As Object = ResourceManager.GetObject("view_3_48x48", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -102,7 +102,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property view_3d_window_48x48() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("view_3d_window_48x48", ajh)
+            Dim obj As Object = ResourceManager.GetObject("view_3d_window_48x48", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -112,7 +112,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property view_4_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("view_4_16x16", ajh)
+            Dim obj As Object = ResourceManager.GetObject("view_4_16x16", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -122,7 +122,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property view_4_48x48() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("view_4_48x48", ajh)
+            Dim obj As Object = ResourceManager.GetObject("view_4_48x48", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -132,7 +132,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property view_5_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("view_5_16x16", ajh)
+            Dim obj As Object = ResourceManager.GetObject("view_5_16x16", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -142,7 +142,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property view_5_48x48() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("view_5_48x48", ajh)
+            Dim obj As Object = ResourceManager.GetObject("view_5_48x48", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -152,7 +152,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property view_long_section_window_48x48() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("view_long_section_window_48x48", ajh)
+            Dim obj As Object = ResourceManager.GetObject("view_long_section_window_48x48", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -162,7 +162,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property view_plan_window_48x48() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("view_plan_window_48x48", ajh)
+            Dim obj As Object = ResourceManager.GetObject("view_plan_window_48x48", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -172,7 +172,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property view_ring_window_48x48() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("view_ring_window_48x48", ajh)
+            Dim obj As Object = ResourceManager.GetObject("view_ring_window_48x48", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -182,7 +182,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property view_table_priming_points2_48x48() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("view_table_priming_points2_48x48", ajh)
+            Dim obj As Object = ResourceManager.GetObject("view_table_priming_points2_48x48", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -192,7 +192,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property view_table_rings_48x48() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("view_table_rings_48x48", ajh)
+            Dim obj As Object = ResourceManager.GetObject("view_table_rings_48x48", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -202,7 +202,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property view_table_stope_48x48() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("view_table_stope_48x48", ajh)
+            Dim obj As Object = ResourceManager.GetObject("view_table_stope_48x48", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -212,7 +212,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property views_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("views_32x32", ajh)
+            Dim obj As Object = ResourceManager.GetObject("views_32x32", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -222,7 +222,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property warning_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("warning_16x16", ajh)
+            Dim obj As Object = ResourceManager.GetObject("warning_16x16", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -232,7 +232,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property warning_24x24() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("warning_24x24", ajh)
+            Dim obj As Object = ResourceManager.GetObject("warning_24x24", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -242,7 +242,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property warning_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("warning_32x32", ajh)
+            Dim obj As Object = ResourceManager.GetObject("warning_32x32", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -252,7 +252,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property warning_40x40() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("warning_40x40", ajh)
+            Dim obj As Object = ResourceManager.GetObject("warning_40x40", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -262,7 +262,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property warning_48x48() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("warning_48x48", ajh)
+            Dim obj As Object = ResourceManager.GetObject("warning_48x48", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -272,7 +272,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property warning_64x64() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("warning_64x64", ajh)
+            Dim obj As Object = ResourceManager.GetObject("warning_64x64", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -282,7 +282,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property warning_small_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("warning_small_16x16", ajh)
+            Dim obj As Object = ResourceManager.GetObject("warning_small_16x16", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -292,7 +292,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property waste_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("waste_16x16", ajh)
+            Dim obj As Object = ResourceManager.GetObject("waste_16x16", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -302,7 +302,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property waste_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("waste_32x32", ajh)
+            Dim obj As Object = ResourceManager.GetObject("waste_32x32", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -312,7 +312,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property waste_open_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("waste_open_16x16", ajh)
+            Dim obj As Object = ResourceManager.GetObject("waste_open_16x16", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -322,7 +322,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property weight_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("weight_16x16", ajh)
+            Dim obj As Object = ResourceManager.GetObject("weight_16x16", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -332,7 +332,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property weight_calculator_48x48() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("weight_calculator_48x48", ajh)
+            Dim obj As Object = ResourceManager.GetObject("weight_calculator_48x48", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -342,7 +342,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property window_aegis_spreadsheet_64x64() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("window_aegis_spreadsheet_64x64", ajh)
+            Dim obj As Object = ResourceManager.GetObject("window_aegis_spreadsheet_64x64", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -352,7 +352,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property window_spreadsheet_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("window_spreadsheet_16x16", ajh)
+            Dim obj As Object = ResourceManager.GetObject("window_spreadsheet_16x16", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -362,7 +362,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property window_spreadsheet_48x48() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("window_spreadsheet_48x48", ajh)
+            Dim obj As Object = ResourceManager.GetObject("window_spreadsheet_48x48", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -372,7 +372,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property wireframe_collection_folder_closed_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("wireframe_collection_folder_closed_16x16", ajh)
+            Dim obj As Object = ResourceManager.GetObject("wireframe_collection_folder_closed_16x16", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -382,7 +382,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property wireframe_collection_folder_open_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("wireframe_collection_folder_open_16x16", ajh)
+            Dim obj As Object = ResourceManager.GetObject("wireframe_collection_folder_open_16x16", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -392,7 +392,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property Workflow_32x32() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("Workflow_32x32", ajh)
+            Dim obj As Object = ResourceManager.GetObject("Workflow_32x32", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -402,7 +402,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property Workflow_40x40() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("Workflow_40x40", ajh)
+            Dim obj As Object = ResourceManager.GetObject("Workflow_40x40", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -412,7 +412,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property Workflow_40x401() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("Workflow_40x401", ajh)
+            Dim obj As Object = ResourceManager.GetObject("Workflow_40x401", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -422,7 +422,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property Workflow_48x48() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("Workflow_48x48", ajh)
+            Dim obj As Object = ResourceManager.GetObject("Workflow_48x48", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -432,7 +432,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property workflow_new_pattern() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("workflow_new_pattern", ajh)
+            Dim obj As Object = ResourceManager.GetObject("workflow_new_pattern", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -442,7 +442,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property workflow_new_pattern_c() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("workflow_new_pattern_c", ajh)
+            Dim obj As Object = ResourceManager.GetObject("workflow_new_pattern_c", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -452,7 +452,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property workflow_redesign() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("workflow_redesign", ajh)
+            Dim obj As Object = ResourceManager.GetObject("workflow_redesign", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -462,7 +462,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property workflow_redesign_c() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("workflow_redesign_c", ajh)
+            Dim obj As Object = ResourceManager.GetObject("workflow_redesign_c", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -472,7 +472,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property workflow_reflection() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("workflow_reflection", ajh)
+            Dim obj As Object = ResourceManager.GetObject("workflow_reflection", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -482,7 +482,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property workflow_reflection_938x299() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("workflow_reflection_938x299", ajh)
+            Dim obj As Object = ResourceManager.GetObject("workflow_reflection_938x299", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -492,7 +492,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property workflow_reflection_c() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("workflow_reflection_c", ajh)
+            Dim obj As Object = ResourceManager.GetObject("workflow_reflection_c", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -502,7 +502,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property WorkflowWorkboock() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("WorkflowWorkboock", ajh)
+            Dim obj As Object = ResourceManager.GetObject("WorkflowWorkboock", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -512,7 +512,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property XYL() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("XYL", ajh)
+            Dim obj As Object = ResourceManager.GetObject("XYL", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -522,7 +522,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property XYL_1() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("XYL_1", ajh)
+            Dim obj As Object = ResourceManager.GetObject("XYL_1", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -532,7 +532,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property XYR() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("XYR", ajh)
+            Dim obj As Object = ResourceManager.GetObject("XYR", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -542,7 +542,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property XYR_1() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("XYR_1", ajh)
+            Dim obj As Object = ResourceManager.GetObject("XYR_1", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -552,7 +552,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property XZL() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("XZL", ajh)
+            Dim obj As Object = ResourceManager.GetObject("XZL", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -562,7 +562,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property XZL_1() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("XZL_1", ajh)
+            Dim obj As Object = ResourceManager.GetObject("XZL_1", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -572,7 +572,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property XZR() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("XZR", ajh)
+            Dim obj As Object = ResourceManager.GetObject("XZR", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -582,7 +582,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property XZR_1() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("XZR_1", ajh)
+            Dim obj As Object = ResourceManager.GetObject("XZR_1", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -592,7 +592,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property YXL() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("YXL", ajh)
+            Dim obj As Object = ResourceManager.GetObject("YXL", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -602,7 +602,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property YXL_1() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("YXL_1", ajh)
+            Dim obj As Object = ResourceManager.GetObject("YXL_1", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -612,7 +612,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property YXR() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("YXR", ajh)
+            Dim obj As Object = ResourceManager.GetObject("YXR", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -622,7 +622,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property YXR_1() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("YXR_1", ajh)
+            Dim obj As Object = ResourceManager.GetObject("YXR_1", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -632,7 +632,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property YZL() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("YZL", ajh)
+            Dim obj As Object = ResourceManager.GetObject("YZL", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -642,7 +642,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property YZL_1() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("YZL_1", ajh)
+            Dim obj As Object = ResourceManager.GetObject("YZL_1", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -652,7 +652,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property YZR() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("YZR", ajh)
+            Dim obj As Object = ResourceManager.GetObject("YZR", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -662,7 +662,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property YZR_1() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("YZR_1", ajh)
+            Dim obj As Object = ResourceManager.GetObject("YZR_1", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -672,7 +672,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property Z_X_1() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("Z_X_1", ajh)
+            Dim obj As Object = ResourceManager.GetObject("Z_X_1", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -682,7 +682,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property ZminusX() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("ZminusX", ajh)
+            Dim obj As Object = ResourceManager.GetObject("ZminusX", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -692,7 +692,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property zoom_fit_16x16() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("zoom_fit_16x16", ajh)
+            Dim obj As Object = ResourceManager.GetObject("zoom_fit_16x16", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -702,7 +702,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property ZXL() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("ZXL", ajh)
+            Dim obj As Object = ResourceManager.GetObject("ZXL", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -712,7 +712,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property ZXL_1() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("ZXL_1", ajh)
+            Dim obj As Object = ResourceManager.GetObject("ZXL_1", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -722,7 +722,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property ZXR() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("ZXR", ajh)
+            Dim obj As Object = ResourceManager.GetObject("ZXR", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -732,7 +732,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property ZXR_1() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("ZXR_1", ajh)
+            Dim obj As Object = ResourceManager.GetObject("ZXR_1", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -742,7 +742,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property ZYL() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("ZYL", ajh)
+            Dim obj As Object = ResourceManager.GetObject("ZYL", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -752,7 +752,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property ZYL_1() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("ZYL_1", ajh)
+            Dim obj As Object = ResourceManager.GetObject("ZYL_1", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -762,7 +762,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property ZYR() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("ZYR", ajh)
+            Dim obj As Object = ResourceManager.GetObject("ZYR", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
@@ -772,7 +772,7 @@ Partial Module Resources
     '</summary>
     Friend ReadOnly Property ZYR_1() As System.Drawing.Bitmap
         Get
-            Dim obj As Object = axee.GetObject("ZYR_1", ajh)
+            Dim obj As Object = ResourceManager.GetObject("ZYR_1", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
