@@ -228,15 +228,15 @@ Partial Public Class RelativeHolesPositions
         If (Me.LastRingSet Is Nothing) Then
             Return
         End If
-        For Each current As RingEntity In rc.RingEntities
-            If (current.Ring Is Nothing) Then
+        For Each ringEntity As RingEntity In rc.RingEntities
+            If (ringEntity.Ring Is Nothing) Then
                 Continue For
             End If
-            Dim relation As RingEntityRelation = Me.ObtainNewRingEntityRelations(current)
+            Dim relation As RingEntityRelation = Me.ObtainNewRingEntityRelations(ringEntity)
             If (relation Is Nothing) Then
                 Continue For
             End If
-            Me.RingEntityRelations.Add(current, relation)
+            Me.RingEntityRelations.Add(ringEntity, relation)
         Next
     End Sub
 

@@ -227,10 +227,10 @@ Public Class RingHoleCostTableHeader
         Dim filteredProperties = New PropertyDescriptorCollection(New PropertyDescriptor(0) {})
         filteredProperties.RemoveAt(0)
         Dim validProps = GetValidProperties(Me.ColumnValue)
-        For Each current As PropertyDescriptor In collection
+        For Each descriptor As PropertyDescriptor In collection
             ' Only properties whose names appear exactly (case-sensitive) in the valid list are
             ' shown in the property grid.
-            If validProps.Contains(current.Name) Then filteredProperties.Add(current)
+            If validProps.Contains(descriptor.Name) Then filteredProperties.Add(descriptor)
         Next
         Return filteredProperties
     End Function

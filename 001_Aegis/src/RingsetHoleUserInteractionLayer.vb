@@ -247,11 +247,11 @@ Public Class RingsetHoleUserInteractionLayer
 		Dim unavailableHoles = RingsetHolesScreenElement.GetUnavailableHoles
 		Using enumerator As IEnumerator(Of KeyValuePair(Of Hole, ScreenHole)) = RingsetHolesScreenElement.HoleCenters.GetEnumerator()
 			While enumerator.MoveNext()
-				Dim current As KeyValuePair(Of Hole, ScreenHole) = enumerator.Current
-				Dim currentHole = current.Key
+				Dim holeCenter As KeyValuePair(Of Hole, ScreenHole) = enumerator.Current
+				Dim currentHole = holeCenter.Key
 				If Not unavailableHoles.Contains(currentHole) AndAlso
-				current.Value IsNot Nothing AndAlso
-				postSelectionInclusiveRectangle.Contains(current.Value.CenterPoint) Then
+				holeCenter.Value IsNot Nothing AndAlso
+				postSelectionInclusiveRectangle.Contains(holeCenter.Value.CenterPoint) Then
 					newlySelectedHoles.Add(currentHole)
 				End If
 			End While

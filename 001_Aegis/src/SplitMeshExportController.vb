@@ -105,10 +105,10 @@ Public Class SplitMeshExportController
     Public Function GetExportMeshes() As AegisMeshList
         If SplitMeshController IsNot Nothing AndAlso SplitMeshController.GeneratedMeshes IsNot Nothing Then
             Dim result As New AegisMeshList
-            For Each current As AegisMesh In _splitMeshController.GeneratedMeshes
+            For Each generatedMesh As AegisMesh In _splitMeshController.GeneratedMeshes
                 ' GroupName and Type are set on the new instances rather than on the entries of
                 ' GeneratedMeshes that the viewport shows.
-                Dim mesh As New AegisMesh(current)
+                Dim mesh As New AegisMesh(generatedMesh)
                 mesh.GroupName = _groupName
                 mesh.Type = AegisMesh.MeshType.Unspecified
                 result.Add(mesh)
