@@ -9,8 +9,8 @@ Namespace Controls.New_Hole_Layout_Grid
 		Inherits BasicGridContextMenu
 
 		Private ReadOnly btnCopy As ButtonItem
-		Private ReadOnly mi As ButtonItem
-		Private ReadOnly mi2 As ButtonItem
+		Private ReadOnly btnUpdateLength As ButtonItem
+		Private ReadOnly btnRodCount As ButtonItem
 		Private ReadOnly btnResetDagGroup As ButtonItem
 		Private ReadOnly btnSetBreakthrough As ButtonItem
 		Private ReadOnly lblSetBreakthrough As LabelItem
@@ -24,14 +24,14 @@ Namespace Controls.New_Hole_Layout_Grid
 			Me.AllowEdit = allowEdit
 			btnCopy = New ButtonItem(String.Empty, My.Resources.UI_Strings.str_Copy)
 			AddHandler btnCopy.Click, AddressOf OnCopyClick
-			mi = New ButtonItem(String.Empty, My.Resources.UI_Strings.str_Update_Hole_Length) With {.BeginGroup = True}
-			AddHandler mi.Click, AddressOf OnUpdateLength
-			mi2 = New ButtonItem(String.Empty, My.Resources.UI_Strings.str_Rod_Count)
-			AddHandler mi2.Click, AddressOf OnUpdateShootingThickness
+			btnUpdateLength = New ButtonItem(String.Empty, My.Resources.UI_Strings.str_Update_Hole_Length) With {.BeginGroup = True}
+			AddHandler btnUpdateLength.Click, AddressOf OnUpdateLength
+			btnRodCount = New ButtonItem(String.Empty, My.Resources.UI_Strings.str_Rod_Count)
+			AddHandler btnRodCount.Click, AddressOf OnUpdateShootingThickness
 			lblSetBreakthrough = New LabelItem(String.Empty, My.Resources.UI_Strings.str_Set_Breakthrough) With {.BeginGroup = True, .FontBold = True}
 			btnSetBreakthrough = New ButtonItem(String.Empty, My.Resources.UI_Strings.str_Breakthrough)
 			AddSetBreakthroughButtonItems()
-			SubItems.AddRange({btnCopy, mi, mi2, lblSetBreakthrough, btnSetBreakthrough})
+			SubItems.AddRange({btnCopy, btnUpdateLength, btnRodCount, lblSetBreakthrough, btnSetBreakthrough})
 		End Sub
 
 		Public Property AllowEdit As Boolean
@@ -92,7 +92,7 @@ Namespace Controls.New_Hole_Layout_Grid
 
 			' Copy is not in this list, so this method never disables it for locked holes or
 			' slots.
-			Dim items As ButtonItem() = {mi, btnSetBreakthrough}
+			Dim items As ButtonItem() = {btnUpdateLength, btnSetBreakthrough}
 			For Each item In items
 				item.Enabled = enable
 				' Visibility follows AllowEdit alone, so items can be visible but disabled.
