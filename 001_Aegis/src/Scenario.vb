@@ -458,8 +458,7 @@ Partial Public Class Scenario
                 'Versions 6 read a Field (CADEntity).
                 'We needed to do this because it was incorrectly saved to file (ed 158974)
                 '---------
-                Dim c As Boolean = bin.ReadBoolean()
-                If c Then
+                If bin.ReadBoolean() Then
                     Try
                         ' Version 6 files store a Field here. It is read only to advance the
                         ' stream and is then discarded.

@@ -235,7 +235,7 @@ Public Class ScenarioCostsForm
     ' Tabs can hold items that are not SuperTabItem, so only those items supply names to avoid.
     Dim existingTabNames = From t As Object In Me.SuperTabControl1.Tabs
                            Where TypeOf t Is SuperTabItem AndAlso t IsNot Nothing
-                           Select CStr(DirectCast(t, SuperTabItem).Text)
+                           Select DirectCast(t, SuperTabItem).Text
 
     ' Each ribbon button can open the same kind of tab more than once, and every tab gets a name
     ' not already in use.
