@@ -155,7 +155,7 @@ Public Module RingEntityBinarySerialization
         ' Only what Write stores reaches the clone. A RingEntity field that is not serialized is
         ' not carried over.
         Dim stream As New IO.MemoryStream
-        Write(re, stream, CType(1000, calmeZo.Aegis.Base.Version))
+        Write(re, stream, calmeZo.Aegis.Base.Version.MostRecent)
         ' Rewind so Read starts at the version header.
         stream.Seek(0, IO.SeekOrigin.Begin)
         Return Read(stream)
@@ -168,7 +168,7 @@ Public Module RingEntityBinarySerialization
         Dim buff As Byte() = New Byte() {}
         If re IsNot Nothing Then
             Using stream As New IO.MemoryStream()
-                Write(re, stream, CType(1000, calmeZo.Aegis.Base.Version))
+                Write(re, stream, calmeZo.Aegis.Base.Version.MostRecent)
                 buff = stream.ToArray()
             End Using
             Return buff

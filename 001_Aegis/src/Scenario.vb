@@ -643,7 +643,7 @@ Partial Public Class Scenario
         Dim num_blasts_to_recopy_start As Integer
         Dim memory_stream As MemoryStream = New MemoryStream()
         ' The clone is made by serializing to version 1000 and then reading that stream back.
-        Me.WriteToStream(memory_stream, CType(1000, calmeZo.Aegis.Base.Version))
+        Me.WriteToStream(memory_stream, calmeZo.Aegis.Base.Version.MostRecent)
         memory_stream.Seek(0, SeekOrigin.Begin)
 
         Dim clonedScenario As Scenario = Nothing

@@ -287,7 +287,7 @@ Partial Public Class ScenarioContext_ProductTable
 
         ' Releases 76 and later always write True followed by the child settings.
         ' ReadFromStream reads these only when the file version is 2 or higher.
-        If saveAsReleaseVersion >= CType(76, calmeZo.Aegis.Base.Version) Then
+        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             writer.Write(True)
             WriteFromChild(outputStream, saveAsReleaseVersion)
         End If
@@ -299,10 +299,10 @@ Partial Public Class ScenarioContext_ProductTable
         ' Release 71 gets table version 1 and releases 76 and later get the current version.
         ' Every other release throws, including 72 to 75.
         Select Case saveAsReleaseVersion
-            Case CType(71, calmeZo.Aegis.Base.Version)
+            Case calmeZo.Aegis.Base.Version.Aegis_2021_2
                 writer.Write(1)
 
-            Case Is >= CType(76, calmeZo.Aegis.Base.Version)
+            Case Is >= calmeZo.Aegis.Base.Version.Aegis_2021_3
                 writer.Write(_CURRENT_VERSION)
 
             Case Else

@@ -104,7 +104,7 @@ Public Class TestAbstractUndoableCommandForm
             As IEnumerable(Of UUBase.AbstractUndoableCommand.ErrorCodes)
             ' Only code 51 is listed here, and it is the only code GetInternalExecutionErrors
             ' produces.
-            Return New UUBase.AbstractUndoableCommand.ErrorCodes() {CType(51, UUBase.AbstractUndoableCommand.ErrorCodes)}
+            Return New UUBase.AbstractUndoableCommand.ErrorCodes() {UUBase.AbstractUndoableCommand.ErrorCodes.TestExceptionWithOverriddenErrorMessage}
         End Function
 
         Protected Overrides Function GetProgressBarTextWhenUndoingBeforeAnExecution() As String
@@ -187,7 +187,7 @@ Public Class TestAbstractUndoableCommandForm
             ' and the formatter turns it into "Cannot execute step 1000".
             If DoubleExtensions.EffectivelyEquals(_value_new, 1000) _
                 AndAlso Not (DoubleExtensions.EffectivelyZero(_value_new)) Then
-                errors.Add(CType(51, ErrorCodes))
+                errors.Add(ErrorCodes.TestExceptionWithOverriddenErrorMessage)
             End If
             Return errors
 
