@@ -221,7 +221,7 @@ Public Class RingContext_ProductTable
         writer.Write(_displayedUnit)
 
         'now write child class info
-        If saveAsReleaseVersion >= 76 Then
+        If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
             writer.Write(True)
             WriteFromChild(outputStream, saveAsReleaseVersion)
         End If
@@ -236,10 +236,10 @@ Public Class RingContext_ProductTable
         ' Release 71 maps to table version 1 and 76 or later to the current version. Any other
         ' release, including 72 to 75, throws, so nothing partial is written for it.
         Select Case saveAsReleaseVersion
-            Case 71
+            Case calmeZo.Aegis.Base.Version.Aegis_2021_2
                 writer.Write(1)
                 Return
-            Case Is >= 76
+            Case Is >= calmeZo.Aegis.Base.Version.Aegis_2021_3
                 writer.Write(_CURRENT_VERSION)
                 Return
             Case Else

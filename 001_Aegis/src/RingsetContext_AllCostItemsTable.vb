@@ -247,7 +247,7 @@ Public Class RingsetContext_AllCostItemsTable
         writer.Write(CInt(_displayedUnit))
         ' Only releases 76 and later get the flag and child data. The flag is always written as
         ' True here.
-        If (saveAsReleaseVersion >= 76) Then
+        If (saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2021_3) Then
             writer.Write(True)
             WriteFromChild(outputStream, saveAsReleaseVersion)
         End If
@@ -265,7 +265,7 @@ Public Class RingsetContext_AllCostItemsTable
             Case Global.calmeZo.Aegis.Base.Version.Aegis_2021_2
                 writer.Write(1)
             Case Else
-                If saveAsReleaseVersion >= 76 Then
+                If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
                     writer.Write(_CURRENT_VERSION)
                     Return
                 End If

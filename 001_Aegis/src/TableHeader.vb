@@ -747,7 +747,7 @@ Public MustInherit Class TableHeader
          Exit Sub
       End If
 
-      If saveAsReleaseVersion < 76 Then
+      If saveAsReleaseVersion < calmeZo.Aegis.Base.Version.Aegis_2021_3 Then
          Throw New VersionToWriteNotSupportedException(Me)
       Else
          WriteVersion(CURRENT_VERSION, outputStream, saveAsReleaseVersion)
