@@ -8,15 +8,12 @@ Partial Class ReflectionCalculatorView
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
-            If disposing AndAlso teg IsNot Nothing Then
-                teg.Dispose()
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
             End If
         Finally
             MyBase.Dispose(disposing)
         End Try
     End Sub
-
-    'Windows Form 設計工具所需的
-    Private teg As System.ComponentModel.IContainer
 
 End Class

@@ -7,7 +7,7 @@ Partial Class ReflectionCalculatorView
 
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
-        Me.teg = New System.ComponentModel.Container()
+        Me.components = New System.ComponentModel.Container()
         Me.SuperTooltip1 = New DevComponents.DotNetBar.SuperTooltip()
         Me.btn_options = New SmallSettingsMenuButtonItemWithBasicControlUnitSelection() With {.Name = "btn_options"}
         Me.PanelEx1 = New DevComponents.DotNetBar.PanelEx() With {.Name = "PanelEx1"}

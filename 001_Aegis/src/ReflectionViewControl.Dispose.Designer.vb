@@ -5,16 +5,13 @@ Partial Class ReflectionViewControl
     <System.Diagnostics.DebuggerNonUserCode()>
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
-            If disposing AndAlso sss IsNot Nothing Then
-                sss.Dispose()
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
             End If
         Finally
             MyBase.Dispose(disposing)
         End Try
 
     End Sub
-
-    'Windows Form 設計工具所需的
-    Private sss As System.ComponentModel.IContainer
 
 End Class
