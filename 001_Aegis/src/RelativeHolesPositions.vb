@@ -228,15 +228,15 @@ Partial Public Class RelativeHolesPositions
         If (Me.LastRingSet Is Nothing) Then
             Return
         End If
-        For Each current As RingEntity In rc.RingEntities
-            If (current.Ring Is Nothing) Then
+        For Each ringEntity As RingEntity In rc.RingEntities
+            If (ringEntity.Ring Is Nothing) Then
                 Continue For
             End If
-            Dim relation As RingEntityRelation = Me.ObtainNewRingEntityRelations(current)
+            Dim relation As RingEntityRelation = Me.ObtainNewRingEntityRelations(ringEntity)
             If (relation Is Nothing) Then
                 Continue For
             End If
-            Me.RingEntityRelations.Add(current, relation)
+            Me.RingEntityRelations.Add(ringEntity, relation)
         Next
     End Sub
 
@@ -373,11 +373,11 @@ Partial Public Class RelativeHolesPositions
     End Sub
 
     Private Function Make_Sure_If_Last_Holes_Are_Overlaping_VeeConsidered(ByVal highestPosotiveP As Point3, ByVal highestNegativeP As Point3, ByVal ringIntersectionLine As Line, ByVal totalHolesRadius__ As Double) As Boolean
-        Dim flag As Boolean = (highestPosotiveP - highestNegativeP).dotProduct(ringIntersectionLine.Direction) < 0.0
+        Dim holesCrossed As Boolean = (highestPosotiveP - highestNegativeP).dotProduct(ringIntersectionLine.Direction) < 0.0
         If (Point3.distanceBetween(highestPosotiveP, highestNegativeP) < totalHolesRadius__) Then
             Return True
         End If
-        Return flag
+        Return holesCrossed
     End Function
 
     ''' <summary>

@@ -405,14 +405,14 @@ Partial Public Class Scenario
             End If
             If bin.ReadBoolean() Then ' Charge list
                 bin.ReadInt32() 'num_rings
-                Dim num As Integer = bin.ReadInt32()
-                For i As Integer = 1 To num
+                Dim count As Integer = bin.ReadInt32()
+                For i As Integer = 1 To count
                     bin.ReadDouble()
                 Next
-                ' This loop runs num + 1 times (0 To num), so it reads one more triple than
-                ' the num doubles above. The bounds must match old files exactly for the
+                ' This loop runs count + 1 times (0 To count), so it reads one more triple than
+                ' the count doubles above. The bounds must match old files exactly for the
                 ' following fields to stay aligned.
-                For j As Integer = 0 To num
+                For j As Integer = 0 To count
                     bin.ReadDouble()
                     bin.ReadDouble()
                     bin.ReadString()
@@ -458,8 +458,7 @@ Partial Public Class Scenario
                 'Versions 6 read a Field (CADEntity).
                 'We needed to do this because it was incorrectly saved to file (ed 158974)
                 '---------
-                Dim c As Boolean = bin.ReadBoolean()
-                If c Then
+                If bin.ReadBoolean() Then
                     Try
                         ' Version 6 files store a Field here. It is read only to advance the
                         ' stream and is then discarded.
@@ -644,7 +643,7 @@ Partial Public Class Scenario
         Dim num_blasts_to_recopy_start As Integer
         Dim memory_stream As MemoryStream = New MemoryStream()
         ' The clone is made by serializing to version 1000 and then reading that stream back.
-        Me.WriteToStream(memory_stream, CType(1000, calmeZo.Aegis.Base.Version))
+        Me.WriteToStream(memory_stream, calmeZo.Aegis.Base.Version.MostRecent)
         memory_stream.Seek(0, SeekOrigin.Begin)
 
         Dim clonedScenario As Scenario = Nothing
