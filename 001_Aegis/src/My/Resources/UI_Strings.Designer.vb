@@ -58,7 +58,6 @@ Namespace My.Resources
             End Get
             Set
                 resourceCulture = value
-                bzz = value
             End Set
         End Property
 

@@ -11,7 +11,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Open_Cost_Model_Manager() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(15964), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(15964), resourceCulture)
             End Get
         End Property
 
@@ -21,7 +21,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Open_Existing_Project_Save_Current() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(15968), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(15968), resourceCulture)
             End Get
         End Property
 
@@ -31,7 +31,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Open_File_Location() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(15972), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(15972), resourceCulture)
             End Get
         End Property
 
@@ -41,7 +41,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Open_File_Location1() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(15976), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(15976), resourceCulture)
             End Get
         End Property
 
@@ -51,7 +51,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Open_Host_Rock() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(15980), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(15980), resourceCulture)
             End Get
         End Property
 
@@ -61,7 +61,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Open_Ore() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(15984), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(15984), resourceCulture)
             End Get
         End Property
 
@@ -71,7 +71,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Open_Project() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(15988), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(15988), resourceCulture)
             End Get
         End Property
 
@@ -81,7 +81,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Open_read_only_database_view_of_the() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(15992), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(15992), resourceCulture)
             End Get
         End Property
 
@@ -91,7 +91,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Open_read_only_database_view_of_the1() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(15996), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(15996), resourceCulture)
             End Get
         End Property
 
@@ -101,7 +101,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Open_read_only_database_view_of_the2() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16000), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16000), resourceCulture)
             End Get
         End Property
 
@@ -111,7 +111,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Open_read_only_database_view_of_the3() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16004), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16004), resourceCulture)
             End Get
         End Property
 
@@ -121,7 +121,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Open_read_only_database_view_of_the4() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16008), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16008), resourceCulture)
             End Get
         End Property
 
@@ -131,7 +131,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Open_Scenario_Costs() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16012), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16012), resourceCulture)
             End Get
         End Property
 
@@ -141,7 +141,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Open_Scenario_Costs_Disabled() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16016), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16016), resourceCulture)
             End Get
         End Property
 
@@ -151,7 +151,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Open_the_break_workbook_to_access() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16020), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16020), resourceCulture)
             End Get
         End Property
 
@@ -161,7 +161,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Open_the_help_file_directly_related_to() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16024), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16024), resourceCulture)
             End Get
         End Property
 
@@ -171,7 +171,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Open_VOD_Pattern_Calculator() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16028), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16028), resourceCulture)
             End Get
         End Property
 
@@ -181,7 +181,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Open1() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16032), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16032), resourceCulture)
             End Get
         End Property
 
@@ -191,7 +191,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_OpenMultiValueEditForm() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16036), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16036), resourceCulture)
             End Get
         End Property
 
@@ -201,7 +201,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Operating() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16040), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16040), resourceCulture)
             End Get
         End Property
 
@@ -211,7 +211,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Operation_could_not_be_completed() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16044), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16044), resourceCulture)
             End Get
         End Property
 
@@ -221,7 +221,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Options() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16048), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16048), resourceCulture)
             End Get
         End Property
 
@@ -231,7 +231,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Options_for() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16052), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16052), resourceCulture)
             End Get
         End Property
 
@@ -241,7 +241,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Options1() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16056), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16056), resourceCulture)
             End Get
         End Property
 
@@ -251,7 +251,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Or() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16060), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16060), resourceCulture)
             End Get
         End Property
 
@@ -261,7 +261,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_or_greater() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16064), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16064), resourceCulture)
             End Get
         End Property
 
@@ -271,7 +271,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_OrCloseThisFormToProceedWithAegisInALimitedCapacity() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16068), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16068), resourceCulture)
             End Get
         End Property
 
@@ -281,7 +281,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Order() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16072), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16072), resourceCulture)
             End Get
         End Property
 
@@ -291,7 +291,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Order_Number() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16076), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16076), resourceCulture)
             End Get
         End Property
 
@@ -301,7 +301,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_ore() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16080), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16080), resourceCulture)
             End Get
         End Property
 
@@ -311,7 +311,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Ore_and_Host_volumes_may_be_inaccurate() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16084), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16084), resourceCulture)
             End Get
         End Property
 
@@ -321,7 +321,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Ore_Color() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16088), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16088), resourceCulture)
             End Get
         End Property
 
@@ -331,7 +331,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Ore_Contacts() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16092), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16092), resourceCulture)
             End Get
         End Property
 
@@ -341,7 +341,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Ore_Contacts_and_Stope_Shapes() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16096), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16096), resourceCulture)
             End Get
         End Property
 
@@ -351,7 +351,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Ore_Contacts_or_Stope_Shapes() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16100), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16100), resourceCulture)
             End Get
         End Property
 
@@ -361,7 +361,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Ore_Distribution_Style() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16104), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16104), resourceCulture)
             End Get
         End Property
 
@@ -371,7 +371,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Ore_per_Length_Drilled() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16108), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16108), resourceCulture)
             End Get
         End Property
 
@@ -381,7 +381,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Ore_Tonnage() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16112), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16112), resourceCulture)
             End Get
         End Property
 
@@ -391,7 +391,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Ore_Type() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16116), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16116), resourceCulture)
             End Get
         End Property
 
@@ -401,7 +401,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Ore_Value() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16120), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16120), resourceCulture)
             End Get
         End Property
 
@@ -411,7 +411,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Ore_Volume() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16124), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16124), resourceCulture)
             End Get
         End Property
 
@@ -421,7 +421,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Ore_volume_could_not_be_calculated() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16128), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16128), resourceCulture)
             End Get
         End Property
 
@@ -431,7 +431,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Ore_Voxels() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16132), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16132), resourceCulture)
             End Get
         End Property
 
@@ -441,7 +441,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Ore1() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16136), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16136), resourceCulture)
             End Get
         End Property
 
@@ -451,7 +451,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Orebody() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16140), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16140), resourceCulture)
             End Get
         End Property
 
@@ -461,7 +461,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Origin() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16144), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16144), resourceCulture)
             End Get
         End Property
 
@@ -471,7 +471,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Original_Reflection_Point() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16148), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16148), resourceCulture)
             End Get
         End Property
 
@@ -481,7 +481,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Original_Reflection_Point_Energy() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16152), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16152), resourceCulture)
             End Get
         End Property
 
@@ -491,7 +491,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Original_Reflection_Point_Weight() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16156), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16156), resourceCulture)
             End Get
         End Property
 
@@ -501,7 +501,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_OS_Information() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16160), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16160), resourceCulture)
             End Get
         End Property
 
@@ -511,7 +511,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_OS_Information1() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16164), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16164), resourceCulture)
             End Get
         End Property
 
@@ -521,7 +521,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_OS_Information2() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16168), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16168), resourceCulture)
             End Get
         End Property
 
@@ -531,7 +531,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Other() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16172), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16172), resourceCulture)
             End Get
         End Property
 
@@ -541,7 +541,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Others() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16176), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16176), resourceCulture)
             End Get
         End Property
 
@@ -551,7 +551,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Outer_Circle_Line_Style() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16180), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16180), resourceCulture)
             End Get
         End Property
 
@@ -561,7 +561,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Outline_Style() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16184), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16184), resourceCulture)
             End Get
         End Property
 
@@ -571,7 +571,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Outside_of_Cost_Model_Directory() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16188), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16188), resourceCulture)
             End Get
         End Property
 
@@ -581,7 +581,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Overlap() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16192), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16192), resourceCulture)
             End Get
         End Property
 
@@ -591,7 +591,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Overlay_Attenuation_Curve() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16196), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16196), resourceCulture)
             End Get
         End Property
 
@@ -601,7 +601,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Overlay_Curve() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16200), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16200), resourceCulture)
             End Get
         End Property
 
@@ -611,7 +611,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Overlay_Value() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16204), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16204), resourceCulture)
             End Get
         End Property
 
@@ -621,7 +621,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Overlay_Value1() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16208), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16208), resourceCulture)
             End Get
         End Property
 
@@ -631,7 +631,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Override_Spacing() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16212), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16212), resourceCulture)
             End Get
         End Property
 
@@ -641,7 +641,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Override_Toe_and_Collar_Spacing() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16216), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16216), resourceCulture)
             End Get
         End Property
 
@@ -651,7 +651,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Overrides_the_stles_for_the_reference() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16220), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16220), resourceCulture)
             End Get
         End Property
 
@@ -661,7 +661,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_OverrideStyle() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16224), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16224), resourceCulture)
             End Get
         End Property
 
@@ -671,7 +671,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Pa() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16228), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16228), resourceCulture)
             End Get
         End Property
 
@@ -681,7 +681,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Padding_from_the_outer_border_used_to() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16232), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16232), resourceCulture)
             End Get
         End Property
 
@@ -691,7 +691,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Page() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16236), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16236), resourceCulture)
             End Get
         End Property
 
@@ -701,7 +701,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Page_Count() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16240), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16240), resourceCulture)
             End Get
         End Property
 
@@ -711,7 +711,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Page_Range_Input() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16244), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16244), resourceCulture)
             End Get
         End Property
 
@@ -721,7 +721,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Pan() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16248), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16248), resourceCulture)
             End Get
         End Property
 
@@ -731,7 +731,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Pan_Alt_Middle_Click_and_Drag() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16252), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16252), resourceCulture)
             End Get
         End Property
 
@@ -741,7 +741,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Panel_Color() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16256), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16256), resourceCulture)
             End Get
         End Property
 
@@ -751,7 +751,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Parameter() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16260), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16260), resourceCulture)
             End Get
         End Property
 
@@ -761,7 +761,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Parameter_Gauge() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16264), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16264), resourceCulture)
             End Get
         End Property
 
@@ -771,7 +771,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Parameter_Units_Mean_Comments() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16268), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16268), resourceCulture)
             End Get
         End Property
 
@@ -781,7 +781,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Parent_Blocks() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16272), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16272), resourceCulture)
             End Get
         End Property
 
@@ -791,7 +791,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Part_of_another_Blast() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16276), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16276), resourceCulture)
             End Get
         End Property
 
@@ -801,7 +801,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Part_of_Blast() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16280), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16280), resourceCulture)
             End Get
         End Property
 
@@ -811,7 +811,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Partial() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16284), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16284), resourceCulture)
             End Get
         End Property
 
@@ -821,7 +821,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Partial_CAD_integration() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16288), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16288), resourceCulture)
             End Get
         End Property
 
@@ -831,7 +831,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Parts() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16292), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16292), resourceCulture)
             End Get
         End Property
 
@@ -841,7 +841,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Passing() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16296), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16296), resourceCulture)
             End Get
         End Property
 
@@ -851,7 +851,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Paste() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16300), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16300), resourceCulture)
             End Get
         End Property
 
@@ -861,7 +861,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Paste_Ctrl() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16304), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16304), resourceCulture)
             End Get
         End Property
 
@@ -871,7 +871,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Paste_Into_Cells() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16308), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16308), resourceCulture)
             End Get
         End Property
 
@@ -881,7 +881,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Paste_into_multiple_pages() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16312), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16312), resourceCulture)
             End Get
         End Property
 
@@ -891,7 +891,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Paste_slot_pattern_holes_from() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16316), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16316), resourceCulture)
             End Get
         End Property
 
@@ -901,7 +901,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Paste_the_clipboard_data_into_the() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16320), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16320), resourceCulture)
             End Get
         End Property
 
@@ -911,7 +911,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Paste_the_contents_of_the_clipboard() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16324), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16324), resourceCulture)
             End Get
         End Property
 
@@ -921,7 +921,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Path() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16328), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16328), resourceCulture)
             End Get
         End Property
 
@@ -931,7 +931,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Path_Coordinates() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16332), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16332), resourceCulture)
             End Get
         End Property
 
@@ -941,7 +941,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Path1() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16336), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16336), resourceCulture)
             End Get
         End Property
 
@@ -951,7 +951,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Pattern() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16340), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16340), resourceCulture)
             End Get
         End Property
 
@@ -961,7 +961,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Pattern_Break() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16344), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16344), resourceCulture)
             End Get
         End Property
 
@@ -971,7 +971,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Pattern_Bulk_Internal_Energy() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16348), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16348), resourceCulture)
             End Get
         End Property
 
@@ -981,7 +981,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Pattern_Burden() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16352), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16352), resourceCulture)
             End Get
         End Property
 
@@ -991,7 +991,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Pattern_Burden1() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16356), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16356), resourceCulture)
             End Get
         End Property
 
@@ -1001,7 +1001,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Pattern_Charge_Diameter() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16360), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16360), resourceCulture)
             End Get
         End Property
 
@@ -1011,7 +1011,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Pattern_Charge_Diameter_VOD() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16364), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16364), resourceCulture)
             End Get
         End Property
 
@@ -1021,7 +1021,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Pattern_Detonation_Pressure() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16368), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16368), resourceCulture)
             End Get
         End Property
 
@@ -1031,7 +1031,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Pattern_Extent() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16372), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16372), resourceCulture)
             End Get
         End Property
 
@@ -1041,7 +1041,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Pattern_Extent_Energy_Factor() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16376), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16376), resourceCulture)
             End Get
         End Property
 
@@ -1051,7 +1051,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Pattern_Extent_Powder_Factor_Mass() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16380), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16380), resourceCulture)
             End Get
         End Property
 
@@ -1061,7 +1061,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Pattern_Extent_Powder_Factor_Volume() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16384), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16384), resourceCulture)
             End Get
         End Property
 
@@ -1071,7 +1071,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Pattern_Extent_Radius() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16388), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16388), resourceCulture)
             End Get
         End Property
 
@@ -1081,7 +1081,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Pattern_Extent_Radius1() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16392), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16392), resourceCulture)
             End Get
         End Property
 
@@ -1091,7 +1091,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Pattern_Extent_Tonnage() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16396), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16396), resourceCulture)
             End Get
         End Property
 
@@ -1101,7 +1101,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Pattern_Spacing() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16400), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16400), resourceCulture)
             End Get
         End Property
 
@@ -1111,7 +1111,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Pattern_Volumetric_Reaction_Extent() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16404), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16404), resourceCulture)
             End Get
         End Property
 
@@ -1121,7 +1121,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Peak_Particle_Velocity() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16408), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16408), resourceCulture)
             End Get
         End Property
 
@@ -1131,7 +1131,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Peak_Stress() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16412), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16412), resourceCulture)
             End Get
         End Property
 
@@ -1141,7 +1141,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Penetration_Rate() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16416), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16416), resourceCulture)
             End Get
         End Property
 
@@ -1151,7 +1151,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_Per() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16420), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16420), resourceCulture)
             End Get
         End Property
 
@@ -1161,7 +1161,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_per_blast_table_blastid() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16424), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16424), resourceCulture)
             End Get
         End Property
 
@@ -1171,7 +1171,7 @@ Namespace My.Resources
         Public Shared ReadOnly Property str_per_blast_table_chargecount() As String
             <Global.System.Runtime.CompilerServices.MethodImplAttribute(Global.System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16428), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16428), resourceCulture)
             End Get
         End Property
     End Class

@@ -4,685 +4,685 @@ Namespace My.Resources
 
         Public Shared ReadOnly Property str_per_blast_table_detonatorcount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16432), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16432), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_blast_table_explosivemass() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16436), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16436), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_blast_table_hostrocktonnage() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16440), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16440), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_blast_table_hostrockvalue() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16444), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16444), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_blast_table_hostrockvolume() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16448), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16448), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_blast_table_oretonnage() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16452), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16452), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_blast_table_orevalue() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16456), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16456), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_blast_table_orevolume() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16460), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16460), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_blast_table_primercount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16464), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16464), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_blast_table_ringsinvolved() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16468), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16468), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_blast_table_tonnageenergyfactor() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16472), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16472), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_blast_table_tonnagepowderfactor() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16476), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16476), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_blast_table_tonnagepowderfactor_relativetoANFO() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16480), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16480), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_blast_table_totaltonnage() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16484), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16484), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_blast_table_totalvalue() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16488), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16488), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_blast_table_totalvolume() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16492), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16492), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_blast_table_volumeenergyfactor() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16496), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16496), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_blast_table_volumepowderfactor() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16500), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16500), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_blast_table_volumepowderfactor_relativetoANFO() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16504), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16504), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_diameter_table_diameter() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16508), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16508), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_diameter_table_length() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16512), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16512), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_explosive_table_weight() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16516), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16516), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_azimuth() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16520), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16520), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_breakthroughcount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16524), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16524), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_centroid_collar_x() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16528), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16528), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_centroid_collar_y() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16532), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16532), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_centroid_collar_z() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16536), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16536), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_chargecount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16540), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16540), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_customformula() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16544), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16544), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_detonatorcount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16548), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16548), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_distancetonextring() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16552), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16552), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_distancetopreviousring() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16556), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16556), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_drillid() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16560), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16560), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_dump() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16564), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16564), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_evaluation_density() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16568), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16568), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_evaluation_results() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16572), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16572), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_evaluation_tonnage() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16576), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16576), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_evaluation_volume() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16580), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16580), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_holecount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16584), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16584), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_holediameter() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16588), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16588), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_length_drilled_no_slot() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16592), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16592), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_length_drilled_slot() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16596), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16596), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_length_drilled_total() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16600), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16600), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_length_remaining() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16604), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16604), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_length_remaining_no_slot() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16608), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16608), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_pivotcount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16612), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16612), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_primercount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16616), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16616), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_referencelineid() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16620), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16620), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_referencex() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16624), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16624), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_referencey() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16628), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16628), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_referencez() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16632), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16632), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_ringid() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16636), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16636), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_stopename() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16640), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16640), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_surveyedholecount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16644), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16644), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_tons_remaining() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16648), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16648), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_totalchargelength() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16652), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16652), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_totalchargeweight() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16656), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16656), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_totallengthdrilled() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16660), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16660), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ring_table_uniquedetonatornames() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16664), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16664), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ringset_table_breakthroughcount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16668), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16668), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ringset_table_chargecount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16672), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16672), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ringset_table_customformula() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16676), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16676), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ringset_table_detonatorcount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16680), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16680), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ringset_table_drillid() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16684), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16684), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ringset_table_holecount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16688), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16688), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ringset_table_id() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16692), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16692), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ringset_table_pivotcount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16696), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16696), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ringset_table_primercount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16700), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16700), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ringset_table_referencelineid() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16704), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16704), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ringset_table_ringcount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16708), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16708), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ringset_table_surveyedholecount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16712), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16712), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ringset_table_totalchargelength() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16716), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16716), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ringset_table_totalchargeweight() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16720), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16720), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_ringset_table_totallengthdrilled() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16724), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16724), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_blank() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16728), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16728), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_blastcount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16732), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16732), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_breakthroughcount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16736), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16736), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_chargecount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16740), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16740), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_detonatorcount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16744), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16744), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_holecount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16748), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16748), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_hostrocktonnage() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16752), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16752), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_hostrockvalue() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16756), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16756), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_hostrockvolume() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16760), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16760), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_id() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16764), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16764), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_oretonnage() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16768), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16768), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_orevalue() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16772), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16772), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_orevolume() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16776), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16776), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_pivotcount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16780), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16780), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_primercount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16784), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16784), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_ringcount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16788), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16788), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_ringsetcount() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16792), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16792), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_totalchargelength() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16796), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16796), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_totalchargeweight() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16800), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16800), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_totallengthdrilled() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16804), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16804), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_totaltonnage() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16808), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16808), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_totalvalue() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16812), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16812), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_scenario_table_totalvolume() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16816), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16816), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_sequence_table_detonatorleglength() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16820), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16820), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_sequence_table_distancetocollar() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16824), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16824), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_sequence_table_unique_delays() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16828), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16828), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_slot_hole_table_collarx() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16832), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16832), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_slot_hole_table_collary() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16836), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16836), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_slot_hole_table_collarz() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16840), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16840), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_slot_hole_table_diameter() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16844), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16844), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_slot_hole_table_explosiveweight() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16848), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16848), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_slot_hole_table_id() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16852), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16852), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_slot_hole_table_length() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16856), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16856), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_slot_hole_table_loaded() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16860), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16860), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_slot_hole_table_rod_count() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16864), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16864), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_slot_hole_table_sequence() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16868), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16868), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_slot_hole_table_x() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16872), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16872), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_per_slot_hole_table_y() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16876), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16876), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_percent_dilution_by_volume() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16880), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16880), resourceCulture)
             End Get
         End Property
 
         Public Shared ReadOnly Property str_Percent_Drilled() As String
             Get
-                Return ResourceManager.GetString(k.agb.awqd(16884), bzz)
+                Return ResourceManager.GetString(k.agb.awqd(16884), resourceCulture)
             End Get
         End Property
     End Class
