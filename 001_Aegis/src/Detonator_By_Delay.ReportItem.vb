@@ -98,7 +98,7 @@ Public Class DetonatorByDelayTable
     ''' <param name="columnIndex">The column index</param>
     ''' <returns>The total label for the detonator column, an empty string for delay columns, otherwise Nothing</returns>
     ''' <remarks>
-    '''     10/6/2017 - TFS-Task 2182: Add a "total" field to the end of every column.
+    '''     10/6/2017 - Add a "total" field to the end of every column.
     ''' </remarks>
     Public Overrides Function GetNonCalculatedTotalValue(columnIndex As Integer) As String
         Dim TFH As PerDetonatorByDelayTableHeader

@@ -133,7 +133,6 @@ Partial Public Class Main
         ' folder on the first use.
         Dim defaultValue As String = String.Empty
         Dim proposedName As String
-        '#2876
         defaultValue = DictionaryHelpers.RetrieveValueFromDictionary(Of String)(myu.StringMap, mzq, String.Empty)
 
         ' The file name comes from the ring set if one is given, otherwise the report. Characters

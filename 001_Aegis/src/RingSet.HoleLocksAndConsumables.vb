@@ -246,7 +246,7 @@ Partial Public Class RingSet
         End Set
     End Property
 
-    'Manual Toe/Collar spacing properties for Precondition Drills #86674
+    'Manual Toe/Collar spacing properties for Precondition Drills
     Public ReadOnly Property UseManualToeAndCollarSpacing As Boolean
         Get
             Return _manualToeAndCollarSpacing

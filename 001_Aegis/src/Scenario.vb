@@ -456,7 +456,7 @@ Partial Public Class Scenario
 
             If release_version = 6 Then
                 'Versions 6 read a Field (CADEntity).
-                'We needed to do this because it was incorrectly saved to file (ed 158974)
+                'We needed to do this because it was incorrectly saved to file
                 '---------
                 If bin.ReadBoolean() Then
                     Try

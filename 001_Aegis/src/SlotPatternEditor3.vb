@@ -166,7 +166,7 @@ Public Class SlotPatternEditor3
             If Math.Abs(value - _radius) < 0.00001 Then Exit Property
             _radius = value
 
-            '#11988 User expects to enter diameter, and have snap create radius.
+            'User expects to enter diameter, and have snap create radius.
             SlotEditor1.SelectedHoles.Clear()
 
             ' The selection is cleared first, so the new radius reaches the editor with no holes

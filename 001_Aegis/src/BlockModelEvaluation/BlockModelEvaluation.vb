@@ -182,7 +182,7 @@ Namespace BlockModelEvaluation
 		Public Overloads Function Clone(Optional scenario As Scenario = Nothing) As BlockModelEvaluationRings
 			' The copy is built by a Serialize/Deserialize round trip. It is attached to the given
 			' scenario, or to this one's parent when none is given.
-			Dim assigningScenario As Scenario = If(scenario Is Nothing, Me.ParentScenario, scenario) 'Bug 765
+			Dim assigningScenario As Scenario = If(scenario Is Nothing, Me.ParentScenario, scenario)
 			Return BlockModelEvaluationRings.Deserialize(BlockModelEvaluationRings.Serialize(Me), assigningScenario)
 		End Function
 
@@ -260,7 +260,6 @@ Namespace BlockModelEvaluation
 
 			Logger.Debug("Reading block model...")
 
-			'Bug 1129
 			'create the working/evaluation folder, if exists delete it
 			If IO.Directory.Exists(EvaluationFolder) Then
 				Logger.Debug(String.Format("Deleting evaluation folder: {0}", EvaluationFolder))
@@ -325,7 +324,7 @@ Namespace BlockModelEvaluation
 			End If
 			' Prepare the process to run
 			Dim startInfo As New ProcessStartInfo
-			startInfo.UseShellExecute = True 'Bug 1941
+			startInfo.UseShellExecute = True
 			startInfo.FileName = appFileName
 
 			'Command line is the config file
