@@ -95,24 +95,22 @@ namespace Milarex.Libraries.Notification
             var messageScopeListIter = scopeNameContext.ScopeList.GetEnumerator();
             while (!finished)
             {
-                // scopeListNext reads the context's levels and messageScopeListNext reads the
-                // filter's, despite the names; the branches below rely on this pairing.
-                bool scopeListNext = messageScopeListIter.MoveNext();
-                bool messageScopeListNext = scopeListIter.MoveNext();
+                bool messageScopeListNext = messageScopeListIter.MoveNext();
+                bool scopeListNext = scopeListIter.MoveNext();
 
                 // The context ran out before the filter did, so it is broader than the filter and
                 // is rejected.
-                if (messageScopeListNext && !scopeListNext)
+                if (scopeListNext && !messageScopeListNext)
                 {
                     finished = true;
                     filtered = false;
                 }
-                else if (!messageScopeListNext && scopeListNext)
+                else if (!scopeListNext && messageScopeListNext)
                 {
                     finished = true;
                     filtered = MatchChildScopeBlock;
                 }
-                else if (!messageScopeListNext && !scopeListNext)
+                else if (!scopeListNext && !messageScopeListNext)
                 {
                     finished = true;
                     filtered = true;
