@@ -20,7 +20,7 @@ internal struct LazyBuffers
   /// locks, so two first calls on different threads can each allocate, and the field keeps
   /// whichever write lands last.
   /// </summary>
-  public byte[] GetShortBuffer() => this.ShortBuffer ?? (this.ShortBuffer = new byte[16 /*0x10*/]);
+  public byte[] GetShortBuffer() => this.ShortBuffer ?? (this.ShortBuffer = new byte[16]);
 
   /// <summary>
   /// This is hidden from the debugger the same way as the short buffer's field.

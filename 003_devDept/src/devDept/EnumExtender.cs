@@ -117,16 +117,14 @@ namespace devDept
         /// </exception>
         public static T GetValueFromDisplayName<T>(string displayName) where T : Enum
         {
-            // A local copy is kept for the lambda; the lookup compares with Equals, so matching is
-            // case-sensitive.
-            string displayNameCopy = displayName;
+            // The lookup compares with Equals, so matching is case-sensitive.
             Type type = typeof(T);
             if (enumMapping.TryGetValue(type, out Dictionary<Enum, string> dictionary) &&
                 dictionary.ContainsValue(displayName))
             {
                 // When several values share the same display name, the first pair in dictionary
                 // enumeration order wins.
-                return (T)dictionary.First(a => a.Value.Equals(displayNameCopy)).Key;
+                return (T)dictionary.First(a => a.Value.Equals(displayName)).Key;
             }
             // Also thrown when no name was ever registered for T, even if displayName equals a
             // real member name.

@@ -35,12 +35,12 @@ namespace calmeZo.Utilities.Extensions
             }
 
             var nWeekDays = Math.Floor((double)days / 5);
-            var leftOverDays = (decimal)Math.Floor((decimal)(days % 5));
+            var leftOverDays = Math.Floor((decimal)(days % 5));
             // If the leftover days would pass Friday, the weekend in between is skipped by adding
             // 2.
             if ((int)startDate.DayOfWeek + leftOverDays > (int)DayOfWeek.Friday)
                 leftOverDays += 2;
-            var nDaysToAdd = (double)(nWeekDays * 7 + (double)leftOverDays);
+            var nDaysToAdd = nWeekDays * 7 + (double)leftOverDays;
 
             return startDate.AddDays(nDaysToAdd);
         }

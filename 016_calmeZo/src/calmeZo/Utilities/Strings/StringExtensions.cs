@@ -301,7 +301,7 @@ namespace calmeZo.Utilities.Strings {
 		[MethodImpl(MethodImplOptions.NoInlining)]
 		public static string ToBase64(this byte[] data)
 		{
-			return data == null ? (string)null : Convert.ToBase64String(data);
+			return data == null ? null : Convert.ToBase64String(data);
 		}
 
 		[MethodImpl(MethodImplOptions.NoInlining)]

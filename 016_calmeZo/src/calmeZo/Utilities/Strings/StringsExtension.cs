@@ -108,14 +108,12 @@ namespace calmeZo.Utilities.Strings
             {
                 // Numbers compare by value only when both parts parse as int, so "9" precedes
                 // "10"; a part beyond int range falls back to ordinal-culture text comparison.
-                var isStrANumeric = int.TryParse(stringA, out var nA);
-                if (!isStrANumeric)
+                if (!int.TryParse(stringA, out var nA))
                 {
                     return stringA.CompareTo(stringB);
                 }
 
-                var isStrBNumeric = int.TryParse(stringB, out var nB);
-                if (!isStrBNumeric)
+                if (!int.TryParse(stringB, out var nB))
                 {
                     return stringA.CompareTo(stringB);
                 }
