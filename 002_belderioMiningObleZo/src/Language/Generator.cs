@@ -57,9 +57,7 @@ namespace belderio.Mining.ObleZo.Language
     private void NextLine()
     {
       Append(new string(' ', fixedLineLength - line.Length));
-      line.ToString();
       sb.Append(line.ToString());
-      sb.ToString();
       line.Clear();
     }
 
@@ -171,19 +169,19 @@ namespace belderio.Mining.ObleZo.Language
       GenerateCode(iArgument.Rhs);
     }
 
-    private void GenerateCode(Expression iEexpression)
+    private void GenerateCode(Expression iExpression)
     {
-      if (iEexpression.GetType() == typeof(NumericExpression))
+      if (iExpression.GetType() == typeof(NumericExpression))
       {
-        GenerateCode((NumericExpression)iEexpression);
+        GenerateCode((NumericExpression)iExpression);
         return;
       }
-      if (iEexpression.GetType() == typeof(AlphaExpression))
+      if (iExpression.GetType() == typeof(AlphaExpression))
       {
-        GenerateCode((AlphaExpression)iEexpression);
+        GenerateCode((AlphaExpression)iExpression);
         return;
       }
-      throw new NotSupportedException("Cannot generate code for Expression of type: " + iEexpression.GetType().Name);
+      throw new NotSupportedException("Cannot generate code for Expression of type: " + iExpression.GetType().Name);
     }
 
     private void GenerateCode(NumericExpression iNumericExpression)
@@ -195,7 +193,7 @@ namespace belderio.Mining.ObleZo.Language
 
     private void GenerateCode(AlphaExpression iAlphaExpression)
     {
-      Append(iAlphaExpression.Value.ToString());
+      Append(iAlphaExpression.Value);
     }
 
     /// <summary>
