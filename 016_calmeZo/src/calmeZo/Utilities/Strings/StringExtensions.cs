@@ -1,3 +1,4 @@
+using System;
 using System.Collections.Generic;
 using System.Drawing;
 using System.Globalization;
@@ -13,14 +14,6 @@ using Pluralize.NET;
 using Resources;
 using Serilog;
 using static System.StringComparer;
-using ArgumentException=System.ArgumentException;
-using Convert=System.Convert;
-using DateTime=System.DateTime;
-using Encoding=System.Text.Encoding;
-using Exception=System.Exception;
-using Math=System.Math;
-using Size=System.Drawing.Size;
-using StringSplitOptions=System.StringSplitOptions;
 
 namespace calmeZo.Utilities.Strings {
 	public static class StringExtensions
