@@ -43,7 +43,7 @@ namespace calmeZo.Aegis.Base.Versions
     {
       // MostRecent is left out; after the Reverse below the highest-valued release comes first.
       IEnumerable<AegisRelease> supportedReleases = from Version release
-                                                    in (IEnumerable<Version>)Enum.GetValues ( typeof ( Version ) ).Cast<Version> ().ToList ()
+                                                    in Enum.GetValues ( typeof ( Version ) ).Cast<Version> ().ToList ()
                                                     where release != Version.MostRecent
                                                     select new AegisRelease ( release );
 
