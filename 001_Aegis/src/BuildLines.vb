@@ -208,7 +208,7 @@ Public Class BuildLines
     ''' <summary>
     ''' Triggered when the selected node changes.
     ''' </summary>
-    Private Sub ScenariosTree_AfterProjectNodeSelected(sender As Object, b As LightProjectTree.AfterScenarioNodeEventArgs) _
+    Private Sub ScenariosTree_AfterProjectNodeSelected(sender As Object, e As LightProjectTree.AfterScenarioNodeEventArgs) _
         Handles ScenariosTree.AfterProjectNodeSelected
 
         ' Select the appropriate ring in the ring tree after

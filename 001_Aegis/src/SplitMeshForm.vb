@@ -89,19 +89,19 @@ Public Class SplitMeshForm
         okButton.Enabled = False
     End Sub
 
-    Private Sub OnProcessProgressUpdated(sender As Object, b As AbstractVolumeGenerationController.ProgressUpdatedEventargs) Handles _controller.ProgressUpdated
-        ProgressBar1.StatusText = b.Message
+    Private Sub OnProcessProgressUpdated(sender As Object, e As AbstractVolumeGenerationController.ProgressUpdatedEventargs) Handles _controller.ProgressUpdated
+        ProgressBar1.StatusText = e.Message
         ' Keeps the bar inside 0..100, so 130 shows as 100 and -5 as 0.
-        ProgressBar1.Value = UUBase.Common.Math.Ranges.Clamp(Of Integer)(0, 100, b.Percentage)
+        ProgressBar1.Value = UUBase.Common.Math.Ranges.Clamp(Of Integer)(0, 100, e.Percentage)
     End Sub
 
     Private Sub OnGenerationCanceled(sender As Object, e As EventArgs) Handles _controller.ProcessCanceled
         SetGenerationProgressVisible(False)
     End Sub
 
-    Private Sub OnGenerationError(sender As Object, b As AbstractVolumeGenerationController.ProcessErrorEventargs) Handles _controller.ProcessErrorOccurred
+    Private Sub OnGenerationError(sender As Object, e As AbstractVolumeGenerationController.ProcessErrorEventargs) Handles _controller.ProcessErrorOccurred
         SetGenerationProgressVisible(False)
-        MessageBox.Show(Me, b.Message, My.Resources.UI_Strings.str_Aegis_Exception_Occurred)
+        MessageBox.Show(Me, e.Message, My.Resources.UI_Strings.str_Aegis_Exception_Occurred)
     End Sub
 
     Private Sub OnCancelGenerationClicked(sender As Object, e As EventArgs) Handles btn_cancel_gen.Click
