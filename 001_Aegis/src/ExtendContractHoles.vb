@@ -256,7 +256,7 @@ Public Class ExtendContractHoles
     ''' <returns>The distance from the collar to the first intersection, or positive infinity if there is none.</returns>
     Private Function FindDistanceByMeshIntersection(h As Hole, segments As List(Of LineSegment)) As Double
         Dim l As Double
-        l = [Double].PositiveInfinity 'Initialise l as infinity
+        l = Double.PositiveInfinity 'Initialise l as infinity
         ' take hole l to first segment
 
         For Each s As LineSegment In segments

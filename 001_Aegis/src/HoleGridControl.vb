@@ -141,7 +141,7 @@ Public Class HoleGridControl
         ' Read-only cells such as Status, Order and the count columns are drawn in gray.
         SuperGridControl1.PrimaryGrid.DefaultVisualStyles.CellStyles.[ReadOnly].TextColor = System.Drawing.Color.Gray
         SuperGridControl1.PrimaryGrid.ColumnDragBehavior = DevComponents.DotNetBar.SuperGrid.ColumnDragBehavior.None
-        SuperGridControl1.PrimaryGrid.DefaultVisualStyles.CellStyles.[Default].Padding = New DevComponents.DotNetBar.SuperGrid.Style.Padding(2, 0, 2, 0)
+        SuperGridControl1.PrimaryGrid.DefaultVisualStyles.CellStyles.Default.Padding = New DevComponents.DotNetBar.SuperGrid.Style.Padding(2, 0, 2, 0)
         ' Enter does not move to the next row, so confirming an edit keeps the current row active.
         SuperGridControl1.PrimaryGrid.EnterKeySelectsNextRow = False
         SuperGridControl1.PrimaryGrid.ActiveRowIndicatorStyle = DevComponents.DotNetBar.SuperGrid.ActiveRowIndicatorStyle.Highlight

@@ -86,7 +86,7 @@ Public Class OpenLoadedExplosiveCalculatorButton
             Return String.Empty
         End Get
         Set(value As String)
-            If Not [String].Equals(MyBase.Text, value) Then
+            If Not String.Equals(MyBase.Text, value) Then
                 MyBase.Text = value
             End If
         End Set

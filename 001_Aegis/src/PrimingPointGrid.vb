@@ -138,7 +138,7 @@ Public Class PrimingPointGrid
 		grid_priming_points.PrimaryGrid.ColumnDragBehavior = ColumnDragBehavior.None
 
 		' set cell style to have minimum left and right padding
-		grid_priming_points.PrimaryGrid.DefaultVisualStyles.CellStyles.[Default].Padding = New DevComponents.DotNetBar.SuperGrid.Style.Padding(2, 0, 2, 0)
+		grid_priming_points.PrimaryGrid.DefaultVisualStyles.CellStyles.Default.Padding = New DevComponents.DotNetBar.SuperGrid.Style.Padding(2, 0, 2, 0)
 
 		' do not let enter key select next row, we use enter in various editors
 		grid_priming_points.PrimaryGrid.EnterKeySelectsNextRow = False

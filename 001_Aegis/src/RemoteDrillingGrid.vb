@@ -82,7 +82,7 @@ Public Class RemoteDrillingGrid
         SuperGridControl1.PrimaryGrid.InitialActiveRow = DevComponents.DotNetBar.SuperGrid.RelativeRow.None
         SuperGridControl1.PrimaryGrid.AutoGenerateColumns = False
         SuperGridControl1.PrimaryGrid.ColumnDragBehavior = DevComponents.DotNetBar.SuperGrid.ColumnDragBehavior.None
-        SuperGridControl1.PrimaryGrid.DefaultVisualStyles.CellStyles.[Default].Padding = New DevComponents.DotNetBar.SuperGrid.Style.Padding(2, 0, 2, 0)
+        SuperGridControl1.PrimaryGrid.DefaultVisualStyles.CellStyles.Default.Padding = New DevComponents.DotNetBar.SuperGrid.Style.Padding(2, 0, 2, 0)
         SuperGridControl1.PrimaryGrid.EnterKeySelectsNextRow = True
         SuperGridControl1.PrimaryGrid.ColumnHeaderClickBehavior = DevComponents.DotNetBar.SuperGrid.ColumnHeaderClickBehavior.None
         SuperGridControl1.PrimaryGrid.ActiveRowIndicatorStyle = DevComponents.DotNetBar.SuperGrid.ActiveRowIndicatorStyle.Highlight

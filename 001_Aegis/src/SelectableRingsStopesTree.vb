@@ -362,7 +362,7 @@ Public Class SelectableRingsStopesTree
         ' builds. In the project or scenario layouts the stopes are nested, so nothing is
         ' refreshed.
         For Each tree_node As Node In Me.Nodes
-            If tree_node.[GetType]() Is GetType(StopeNode) Then
+            If tree_node.GetType() Is GetType(StopeNode) Then
                 Dim nodes As NodeCollection = DirectCast(tree_node, StopeNode).Nodes
 
                 If nodes Is Nothing OrElse nodes.Count = 0 Then
@@ -413,7 +413,7 @@ Public Class SelectableRingsStopesTree
         ' Only top-level ring nodes are checked, so this only has an effect after
         ' UpdateTree(List(Of RingEntity)). Nested ring nodes are left alone.
         For Each tree_node As Node In Me.Nodes
-            If tree_node.[GetType]() Is GetType(RingNode) Then
+            If tree_node.GetType() Is GetType(RingNode) Then
                 Me.SetNodeCheckbox(DirectCast(tree_node, RingNode), True)
             End If
         Next
@@ -422,7 +422,7 @@ Public Class SelectableRingsStopesTree
     ''' <summary> Unselect all nodes. </summary>
     Public Sub UnselectAllNodes()
         For Each tree_node As Node In Me.Nodes
-            If tree_node.[GetType]() Is GetType(RingNode) Then
+            If tree_node.GetType() Is GetType(RingNode) Then
                 Me.SetNodeCheckbox(DirectCast(tree_node, RingNode), False)
             End If
         Next
@@ -437,7 +437,7 @@ Public Class SelectableRingsStopesTree
         For Each tree_node As Node In Me.Nodes
             ' Only the first top-level stope node that has children is searched. The result is
             ' returned from that stope, and any later stopes are not visited.
-            If tree_node.[GetType]() Is GetType(StopeNode) Then
+            If tree_node.GetType() Is GetType(StopeNode) Then
                 Dim nodes As NodeCollection = DirectCast(tree_node, StopeNode).Nodes
 
                 If nodes Is Nothing OrElse nodes.Count = 0 Then

@@ -247,7 +247,7 @@ Public Class TestAbstractUndoableCommandForm
                 ' The event is raised on every set, even when the value does not change.
                 RaiseEvent PropertyChanged(Me,
                                            New PropertyChangedEventArgs(
-                                               [String].Empty))
+                                               String.Empty))
             End Set
         End Property
     End Class

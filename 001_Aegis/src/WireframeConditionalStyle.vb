@@ -56,7 +56,7 @@ Public Class WireframeConditionalStyle
 
   ''' <summary>The meshes of one type outlined in a colour and dash, one unit thick.</summary>
   Public Sub New(type As AegisMesh.MeshType, color As System.Drawing.Color, dashStyle As System.Drawing.Drawing2D.DashStyle, visible As Boolean)
-    Me.New(type, New UUBase.Common.ObjectStyles.PolygonStyle(New UUBase.Common.ObjectStyles.FillStyle(System.Drawing.Color.Transparent), New UUBase.Common.ObjectStyles.LineStyle2(color, 1, dashStyle), New UUBase.Common.[String].TextLabel(String.Empty, New UUBase.Common.ObjectStyles.TextStyle())), visible, False)
+    Me.New(type, New UUBase.Common.ObjectStyles.PolygonStyle(New UUBase.Common.ObjectStyles.FillStyle(System.Drawing.Color.Transparent), New UUBase.Common.ObjectStyles.LineStyle2(color, 1, dashStyle), New UUBase.Common.String.TextLabel(String.Empty, New UUBase.Common.ObjectStyles.TextStyle())), visible, False)
   End Sub
 
   Public Shared Function BlankStyle() As WireframeConditionalStyle

@@ -75,7 +75,7 @@ Public Class DeselectableCheckboxAdvTree
         ' counted children also gives Indeterminate.
         Dim state As CheckState = CheckState.Indeterminate
 
-        Dim count As IEnumerable(Of CheckState) = states.[Select](Function(x) x).Distinct()
+        Dim count As IEnumerable(Of CheckState) = states.Select(Function(x) x).Distinct()
 
         If count.Count() = 1 Then state = count.FirstOrDefault()
 

@@ -137,7 +137,7 @@ Public Class DetonatorComboBox
             If _detonatorlistItems Is Nothing Then
                 Return New List(Of Detonator)
             End If
-            Return _detonatorlistItems.[Select](Function(e) e.Detonator).ToList()
+            Return _detonatorlistItems.Select(Function(e) e.Detonator).ToList()
         End Get
     End Property
 

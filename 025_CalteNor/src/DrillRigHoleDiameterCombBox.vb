@@ -5,7 +5,7 @@ Public Class DrillRigHoleDiameterCombBox
 
     Public Sub Initialize(ByVal available As IEnumerable(Of DrillRigHoleDiameter), ByVal hole As Hole, ByVal metric As Boolean)
         For Each diameter As DrillRigHoleDiameter In available
-            Dim name As String = [String].Format(My.Resources.String_HoleDiameterFormat, diameter.HoleDiameter.ToString(), My.Resources.str_mm)
+            Dim name As String = String.Format(My.Resources.String_HoleDiameterFormat, diameter.HoleDiameter.ToString(), My.Resources.str_mm)
             If Not metric Then
                 name = Length.Convert(diameter.HoleDiameter, Length.unit.millimeter, Length.unit.inch).ToString(My.Resources.Format_Meas_diameterInch)
             End If

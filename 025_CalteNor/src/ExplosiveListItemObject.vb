@@ -36,7 +36,7 @@ Public Class ExplosiveListItemObject
         Set(ByVal value As [String])
             ' The shared String.Equals compares Nothing without throwing, so setting the same
             ' value, including Nothing again, raises no event.
-            If [String].Equals(_emptyExplosiveName, value) = False Then
+            If String.Equals(_emptyExplosiveName, value) = False Then
                 _emptyExplosiveName = value
                 ' Only raise the change when no explosive is set, because Name shows the fallback
                 ' name only then and would not change otherwise.
@@ -81,7 +81,7 @@ Public Class ExplosiveListItemObject
     Public ReadOnly Property ID() As String
         Get
             ' Without an explosive the id is an empty string, never Nothing.
-            Dim idTarget As String = [String].Empty
+            Dim idTarget As String = String.Empty
             If _explosive IsNot Nothing Then
                 idTarget = _explosive.ExplosiveID.ToString()
             End If
@@ -101,13 +101,13 @@ Public Class ExplosiveListItemObject
                 Return _explosive.LoadedDensity.FormatDecimal(converter, DisplayBaseUnits, 2, True, True, CChar(" "))
             End If
 
-            Return [String].Empty
+            Return String.Empty
         End Get
     End Property
 
     Public ReadOnly Property Manufacturer() As String
         Get
-            Dim result As String = [String].Empty
+            Dim result As String = String.Empty
             If _explosive IsNot Nothing Then
                 result = _explosive.ManufacturerName
             End If

@@ -72,7 +72,7 @@ Partial Public Class PointConditionalStyleGrid
         criteriaCol.ColumnEdit = filterEditor
         criteriaCol.OptionsColumn.ReadOnly = True
         criteriaCol.OptionsFilter.AllowFilter = False
-        criteriaCol.OptionsColumn.AllowSort = DevExpress.Utils.DefaultBoolean.[False]
+        criteriaCol.OptionsColumn.AllowSort = DevExpress.Utils.DefaultBoolean.False
         criteriaCol.MinWidth = 200
         criteriaCol.MaxWidth = 445
 
@@ -80,7 +80,7 @@ Partial Public Class PointConditionalStyleGrid
         renderOptionCol.Caption = calmeZo.GlobalResources.Localizable.Common.str_Visible
         renderOptionCol.ColumnEdit = vBox
         renderOptionCol.OptionsColumn.AllowSize = False
-        renderOptionCol.OptionsColumn.AllowSort = DefaultBoolean.[False]
+        renderOptionCol.OptionsColumn.AllowSort = DefaultBoolean.False
         renderOptionCol.AppearanceHeader.TextOptions.WordWrap = WordWrap.Wrap
         ' Best width is capped at 60. The header wraps so that a long caption still fits.
         renderOptionCol.Width = renderOptionCol.GetBestWidth

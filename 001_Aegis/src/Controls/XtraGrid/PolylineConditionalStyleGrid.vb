@@ -76,7 +76,7 @@ Public Class PolylineConditionalStyleGrid
             .ColumnEdit = repControl
             .OptionsColumn.ReadOnly = True
             .OptionsFilter.AllowFilter = False
-            .OptionsColumn.AllowSort = DefaultBoolean.[False]
+            .OptionsColumn.AllowSort = DefaultBoolean.False
             .MinWidth = 200
             .MaxWidth = 445         'Change when the user closes the options bar
         End With
@@ -84,7 +84,7 @@ Public Class PolylineConditionalStyleGrid
             .Caption = Localizable.Common.str_Visible
             .ColumnEdit = repoItemCheck
             .OptionsColumn.AllowSize = False
-            .OptionsColumn.AllowSort = DefaultBoolean.[False]
+            .OptionsColumn.AllowSort = DefaultBoolean.False
             .AppearanceHeader.TextOptions.WordWrap = WordWrap.Wrap
             ' The column is first sized to fit its header, then capped at 60 pixels. Resizing is
             ' blocked so the cap holds.

@@ -252,7 +252,7 @@ Namespace StromaSuperGrid.CellEditor
                 ' The digit count comes from the invariant text, but output uses the current
                 ' culture. For 0.125 the format is "f3", shown as "0.125" or "0,125" depending on
                 ' culture.
-                Dim format As String = [String].Format("f{0}", decimalPlaces)
+                Dim format As String = String.Format("f{0}", decimalPlaces)
                 Return d.ToString(format, CultureInfo.CurrentCulture)
             End Get
         End Property

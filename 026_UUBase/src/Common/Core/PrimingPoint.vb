@@ -73,7 +73,7 @@ Namespace Common.Core
         ''' <summary>The distance from the hole's collar.</summary>
         Public ReadOnly Property distanceToCollar As Double
             Get
-                Return If(Charge Is Nothing, _relativePosition, Charge.[To] - _relativePosition)
+                Return If(Charge Is Nothing, _relativePosition, Charge.To - _relativePosition)
             End Get
         End Property
 
@@ -91,7 +91,7 @@ Namespace Common.Core
 
         ''' <summary>The relative position of a point this far from the hole's collar.</summary>
         Public Function GetRelativePositionFromDistanceToHoleCollar(distance As Double) As Double
-            Return If(Charge Is Nothing, distance, Charge.[To] - distance)
+            Return If(Charge Is Nothing, distance, Charge.To - distance)
         End Function
 
         ''' <summary>The relative position kept within the charge (0 to its length).</summary>
