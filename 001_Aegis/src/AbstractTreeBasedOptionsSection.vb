@@ -38,10 +38,10 @@ Public Class AbstractTreeBasedOptionsSection
     End Property
 
     ''' <summary>
-    ''' This runs on dispose, on handle destruction and on every parent change, so OnDisposeControl
-    ''' may run more than once.
+    ''' This runs on dispose only, so a section that is placed in a container or has its handle
+    ''' recreated keeps its sub-sections and handlers while it is in use.
     ''' </summary>
-    Private Sub AbstractTreeBasedOptionsSection_Disposed() Handles Me.Disposed, Me.HandleDestroyed, Me.ParentChanged
+    Private Sub AbstractTreeBasedOptionsSection_Disposed() Handles Me.Disposed
         Me.OnDisposeControl()
     End Sub
 
