@@ -6,6 +6,7 @@ Public Class BlastManagementRingViewSettingsSection
 
     Public Sub New(gs As GlobalSettings, settings As BlastManagementRingViewSettings)
         MyBase.New(gs, settings)
+        InitializeComponent()
         objBlastManagementRingsViewSettings = settings
         InitializeControls()
     End Sub
@@ -45,7 +46,7 @@ Public Class BlastManagementRingViewSettingsSection
 
         chk_grid_show.DataBindings.Clear()
         If objBlastManagementRingsViewSettings IsNot Nothing Then
-            chk_grid_show.DataBindings.Add(New System.Windows.Forms.Binding("Checked", objBlastManagementRingsViewSettings.GridDisplaySettings, "ShowHoleIds", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+            chk_grid_show.DataBindings.Add(New System.Windows.Forms.Binding("Checked", objBlastManagementRingsViewSettings.GridDisplaySettings, "ShowGridLines", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         End If
 
         chk_scale.DataBindings.Clear()
