@@ -27,7 +27,7 @@ Public Class AddBlastToScenarioCommand
     End Property
 
     ''' <summary>
-    ''' Nothing to back up: undo only removes the blast this command added.
+    ''' Keeps the scenario's active blast: undo removes the blast this command added and gives that one back.
     ''' </summary>
     Protected Overrides Sub InternalBackup()
         ' Undo gives the scenario back the blast that was active before.
