@@ -273,6 +273,52 @@ Public Class Comparison
         End Get
     End Property
 
+    Public ReadOnly Property IntersectionCount As Long
+        Get
+            Return Count(IntersectionGrid)
+        End Get
+    End Property
+    Public ReadOnly Property IntersectionOreCount As Long
+        Get
+            Return Count(IntersectionOreGrid)
+        End Get
+    End Property
+    Public ReadOnly Property IntersectionHostCount As Long
+        Get
+            Return Count(IntersectionHostGrid)
+        End Get
+    End Property
+    Public ReadOnly Property IntersectionVolume As Double
+        Get
+            Return IntersectionCount * CellVolume
+        End Get
+    End Property
+    Public ReadOnly Property IntersectionOreVolume As Double
+        Get
+            Return IntersectionOreCount * CellVolume
+        End Get
+    End Property
+    Public ReadOnly Property IntersectionHostVolume As Double
+        Get
+            Return IntersectionHostCount * CellVolume
+        End Get
+    End Property
+    Public ReadOnly Property IntersectionOreTonnage As Double
+        Get
+            Return IntersectionOreVolume * Density(Project?.Ore)
+        End Get
+    End Property
+    Public ReadOnly Property IntersectionHostTonnage As Double
+        Get
+            Return IntersectionHostVolume * Density(Project?.HostRock)
+        End Get
+    End Property
+    Public ReadOnly Property IntersectionTonnage As Double
+        Get
+            Return IntersectionOreTonnage + IntersectionHostTonnage
+        End Get
+    End Property
+
     ''' <summary>The share of the union of both breaks that both hold (percent).</summary>
     Public ReadOnly Property MatchPercent As Double
         Get

@@ -167,6 +167,15 @@ Partial Public Class ComparisonTableHeader
             Case TableField.TotalHostVolumeDifference
                 resultAsDouble = comparison.TotalHostVolumeDifference
 
+            Case TableField.IntersectionVolume
+                resultAsDouble = comparison.IntersectionVolume
+
+            Case TableField.IntersectionOreVolume
+                resultAsDouble = comparison.IntersectionOreVolume
+
+            Case TableField.IntersectionHostVolume
+                resultAsDouble = comparison.IntersectionHostVolume
+
             Case TableField.TotalVolumeDifference
                 resultAsDouble = comparison.TotalDifferenceVolume
 
@@ -196,6 +205,18 @@ Partial Public Class ComparisonTableHeader
                 resultAsLong = comparison.RightMinusLeftHostCount
                 Return resultAsLong.ToString()
 
+            Case TableField.IntersectionVoxelCount
+                resultAsLong = comparison.IntersectionCount
+                Return resultAsLong.ToString()
+
+            Case TableField.IntersectionOreVoxelCount
+                resultAsLong = comparison.IntersectionOreCount
+                Return resultAsLong.ToString()
+
+            Case TableField.IntersectionHostVoxelCount
+                resultAsLong = comparison.IntersectionHostCount
+                Return resultAsLong.ToString()
+
             Case TableField.TotalDifferenceVoxelCount
                 resultAsLong = comparison.TotalDifferenceCount
                 Return resultAsLong.ToString()
@@ -220,6 +241,15 @@ Partial Public Class ComparisonTableHeader
 
             Case TableField.RightMinusLeftHostTonnage
                 resultAsDouble = comparison.RightMinusLeftHostTonnage
+
+            Case TableField.IntersectionTonnage
+                resultAsDouble = comparison.IntersectionTonnage
+
+            Case TableField.IntersectionOreTonnage
+                resultAsDouble = comparison.IntersectionOreTonnage
+
+            Case TableField.IntersectionHostTonnage
+                resultAsDouble = comparison.IntersectionHostTonnage
 
             Case TableField.TotalOreTonnageDifference
                 resultAsDouble = comparison.TotalOreTonnageDifference

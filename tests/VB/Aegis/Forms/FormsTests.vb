@@ -117,6 +117,12 @@ Namespace Aegis.Forms
                 Assert.InRange(comparison.IntersectionGrid.SolidCount, 1, Integer.MaxValue)
                 Assert.Equal(comparison.LeftMinusRightCount, comparison.RightMinusLeftCount)
                 Assert.InRange(comparison.MatchPercent, 20, 45)
+                ' The comparison table's intersection columns show the shared part: its cells and their volume (0.5 m cells).
+                Dim both = comparison.IntersectionGrid.SolidCount
+                Dim column As New Global.Aegis.ComparisonTableHeader() With {.ColumnValue = Global.Aegis.ComparisonTableHeader.TableField.IntersectionVoxelCount}
+                Assert.Equal(both.ToString(), column.getValue(comparison, True))
+                column.ColumnValue = Global.Aegis.ComparisonTableHeader.TableField.IntersectionVolume
+                Assert.Equal(column.formatColumnValue(both * 0.125, True), column.getValue(comparison, True))
 
                 Using saved As New MemoryStream()
                     comparison.Write(saved, calmeZo.Aegis.Base.Version.MostRecent)
