@@ -15,10 +15,10 @@ Public Class BulkOpSplitCharge
 
     ''' <summary>
     ''' Writes both inputs as text into the global string map under the SplitCharge keys, with the
-    ''' distances joined by ".".
+    ''' distances joined by ";", as the hole layout's split charge reads them back.
     ''' </summary>
     Public Sub SaveParameter() Implements IBulkParameter.SaveParameter
-        _gs.StringMap(SplitCharge.DISTANCE_FROM_COLLAR_KEY) = String.Join(".", DistanceFromCollars.Select(Function(x) x.ToString))
+        _gs.StringMap(SplitCharge.DISTANCE_FROM_COLLAR_KEY) = String.Join(";", DistanceFromCollars.Select(Function(x) x.ToString))
         _gs.StringMap(SplitCharge.STEMMING_LENGTH_COLLAR_KEY) = StemmingLengthTextbox.Value.ToString()
     End Sub
 
