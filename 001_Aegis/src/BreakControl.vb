@@ -93,7 +93,6 @@ Partial Public Class BreakControl
         VariationValuesGrid.InitializeData()
         chart_break_extent.DisplayBaseUnits = DisplayBaseUnits
         chart_variance.DisplayBaseUnits = DisplayBaseUnits
-        AddGlobalSettingsHandlers()
 
         ' The labels run from mean minus two standard deviations up to mean plus two.
         ' SelectedBreakModelVariationIndex selects by position in this list, so index 2 is the
