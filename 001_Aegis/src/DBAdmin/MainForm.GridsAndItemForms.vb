@@ -90,9 +90,9 @@ Partial Public Class MainForm
 
 		AddHandler grid.BeforeEdit, AddressOf OnGridBeforeEdit
 
-		grid.AddBindingColumn(My.Resources.UI_Strings.str_ID1, UUBase.Data.Core.Primer.ID, True, False, headerAlignment, textAlignment, True)
-		grid.AddBindingColumn(My.Resources.UI_Strings.str_Name1, UUBase.Data.Core.Primer.Name, True, False, headerAlignment, textAlignment, True)
-		grid.AddBindingColumn(My.Resources.UI_Strings.str_Manufacturer, UUBase.Data.Core.Primer.Manufacturer, True, True, headerAlignment, textAlignment, True)
+		grid.AddBindingColumn(My.Resources.UI_Strings.str_ID1, NameOf(UUBase.Common.Core.DrillRig.ID), True, False, headerAlignment, textAlignment, True)
+		grid.AddBindingColumn(My.Resources.UI_Strings.str_Name1, NameOf(UUBase.Common.Core.DrillRig.Name), True, False, headerAlignment, textAlignment, True)
+		grid.AddBindingColumn(My.Resources.UI_Strings.str_Manufacturer, NameOf(UUBase.Common.Core.DrillRig.Manufacturer), True, True, headerAlignment, textAlignment, True)
 		grid.ActualGridControl.PrimaryGrid.SetSort(grid.Columns(1))
 	End Sub
 

@@ -196,6 +196,17 @@ Namespace Aegis.DBAdmin
         End Sub
 
         <Fact>
+        Public Sub DrillRigsGridShowsTheRigsManufacturer()
+            Dim rig = _repository.DrillRigs.Items.First()
+            rig.Manufacturer = "Rig Maker"
+            Using window = OpenWindow()
+                Dim rows = Member(Of Global.Stroma.Grid.GridControl)(window, "DrillRigsNPGridControl").ActualGridControl.PrimaryGrid.Rows
+                Dim row = rows.Cast(Of DevComponents.DotNetBar.SuperGrid.GridRow)().Single(Function(r) r.DataItem Is rig)
+                Assert.Equal("Rig Maker", row.Cells(2).Value)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub AllMinesAreExportedWhateverTheirNames()
             Dim folder = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
             Directory.CreateDirectory(folder)
