@@ -73,6 +73,7 @@ Partial Public Class MainForm
 		If String.Compare(extension, MineFileExtension) = 0 Then
 			Import(filename, _rfService.Mines, MinesNPGridControl)
 		ElseIf String.Compare(extension, SupplierFileExtension) = 0 Then
+			Import(filename, _rfService.Suppliers, Nothing)
 		ElseIf String.Compare(extension, ExplosiveFileExtension) = 0 Then
 			Import(filename, _rfService.Explosives, ExplosivesNPGridControl)
 		ElseIf String.Compare(extension, RockFileExtension) = 0 Then
@@ -111,7 +112,8 @@ Partial Public Class MainForm
 
 		If item IsNot Nothing Then
 			repository.Add(item)
-			Common.EnumerableEx.Grid_Refill(grid, repository)
+			' Suppliers have no grid of their own in this window.
+			If grid IsNot Nothing Then Common.EnumerableEx.Grid_Refill(grid, repository)
 		End If
 	End Sub
 #End Region

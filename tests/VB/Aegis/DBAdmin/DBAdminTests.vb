@@ -207,6 +207,24 @@ Namespace Aegis.DBAdmin
         End Sub
 
         <Fact>
+        Public Sub ImportedSupplierFileIsAddedAndSaved()
+            Dim supplierFile = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & Global.Aegis.ProjectConstants.SupplierFileExtension)
+            Using gzs As New IO.Compression.GZipStream(New FileStream(supplierFile, FileMode.Create), IO.Compression.CompressionMode.Compress)
+                Call New Supplier With {.Name = "Imported Supplier"}.Write(gzs, Global.calmeZo.Aegis.Base.Version.MostRecent)
+            End Using
+            Try
+                Using window = OpenWindow()
+                    ModalDialogs.PickFile(supplierFile)
+                    Click(window, "ImportButton")
+                    Click(window, "SaveButton")
+                End Using
+            Finally
+                File.Delete(supplierFile)
+            End Try
+            Assert.Contains(Reopened().Suppliers.Items, Function(s) s.Name = "Imported Supplier")
+        End Sub
+
+        <Fact>
         Public Sub AllMinesAreExportedWhateverTheirNames()
             Dim folder = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
             Directory.CreateDirectory(folder)
