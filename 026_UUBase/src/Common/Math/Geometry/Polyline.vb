@@ -256,7 +256,7 @@ Namespace Common.Math.Geometry
         End Function
 
         Public Overrides Function GetHashCode() As Integer
-            Return _pointList.Aggregate(17, Function(h, p) h * 31 + p.GetHashCode())
+            Return _pointList.Aggregate(17, Function(h, p) CInt((h * 31L + p.GetHashCode()) Mod Integer.MaxValue))
         End Function
 
     End Class
