@@ -49,10 +49,8 @@ Public Class DistanceBetween2PolylinesForm
 
             Dim polyline As New UUBase.Common.Math.Geometry.Polyline(cur.points.ToList)
             Dim other As New UUBase.Common.Math.Geometry.Polyline(oth.points.ToList)
-            ' Only the first list's vertices are measured against the second line, and the
-            ' smallest of those distances is shown. Min throws on an empty sequence, so cur must
-            ' hold at least one point.
-            Dim shortestDistance As Double = polyline.Points.Min(Function(s) other.CalculateDistance(s))
+            ' Min throws on an empty sequence, so each line must hold at least one point.
+            Dim shortestDistance As Double = DistanceBetweenLines(polyline, other)
 
             Me.LabelX1.Text = String.Format(My.Resources.UI_Strings.str_Shortest_distance, shortestDistance)
         Else
@@ -70,13 +68,37 @@ Public Class DistanceBetween2PolylinesForm
 
             Dim polyline As New UUBase.Common.Math.Geometry.Polyline(cur.points.ToList)
             Dim other As New UUBase.Common.Math.Geometry.Polyline(oth.points.ToList)
-            ' Same measure as the other handler, first list against second, so the result does not
-            ' depend on which list changed.
-            Dim shortestDistance As Double = polyline.Points.Min(Function(s) other.CalculateDistance(s))
+            ' Same measure as the other handler, so the result does not depend on which list changed.
+            Dim shortestDistance As Double = DistanceBetweenLines(polyline, other)
 
             Me.LabelX1.Text = String.Format(My.Resources.UI_Strings.str_Shortest_distance, shortestDistance)
         Else
             Me.LabelX1.Text = My.Resources.UI_Strings.str_Shortest_distance_polylines_not
         End If
     End Sub
+
+    ''' <summary>
+    ''' The shortest distance between two lines: from each vertex of either line to the other line,
+    ''' and, for each pair of segments, between the points where they pass closest, when both lie
+    ''' inside their segments (zero where the lines cross).
+    ''' </summary>
+    Private Shared Function DistanceBetweenLines(first As Polyline, second As Polyline) As Double
+        Dim shortest As Double = Math.Min(first.Points.Min(Function(p) second.CalculateDistance(p)),
+                                          second.Points.Min(Function(p) first.CalculateDistance(p)))
+        For Each seg1 In first.Segments
+            For Each seg2 In second.Segments
+                Dim u = seg1.Vector, v = seg2.Vector, w = seg1.Point - seg2.Point
+                Dim uu = u.dotProduct(u), uv = u.dotProduct(v), vv = v.dotProduct(v)
+                Dim uw = u.dotProduct(w), vw = v.dotProduct(w)
+                ' Parallel segments give no single pair (infinite or NaN parameters); their vertices above
+                ' already give the distance.
+                Dim s = (uv * vw - vv * uw) / (uu * vv - uv * uv)
+                Dim t = (uu * vw - uv * uw) / (uu * vv - uv * uv)
+                If s > 0 AndAlso s < 1 AndAlso t > 0 AndAlso t < 1 Then
+                    shortest = Math.Min(shortest, Point3.distanceBetween(seg1.Point + s * u, seg2.Point + t * v))
+                End If
+            Next
+        Next
+        Return shortest
+    End Function
 End Class

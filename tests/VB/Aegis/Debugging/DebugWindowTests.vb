@@ -1,5 +1,7 @@
 Imports System.Windows.Forms
+Imports System.Drawing
 Imports DevComponents.DotNetBar
+Imports UUBase.Common.Math.Geometry
 
 Namespace Aegis.Debugging
 
@@ -38,6 +40,27 @@ Namespace Aegis.Debugging
             Assert.False(form.IsDisposed)
             DirectCast(pull.SubItems("btn_pull_n_close"), ButtonItem).RaiseClick()
             Assert.True(form.IsDisposed)
+        End Sub
+
+        ''' <summary>
+        ''' The debug tool that shows the shortest distance between two of the project's lines: a line whose end
+        ''' comes near the middle of the other, one that crosses it, and one that passes 1 m above it.
+        ''' </summary>
+        <Theory>
+        <InlineData(5, 2, 0, 5, 3, 0, 2)>
+        <InlineData(5, -3, 0, 5, 3, 0, 0)>
+        <InlineData(5, -3, 1, 5, 3, 1, 1)>
+        Public Sub TheDistanceToolMeasuresBetweenTheLinesNotOnlyFromTheFirstLinesVertices(x1 As Double, y1 As Double, z1 As Double, x2 As Double, y2 As Double, z2 As Double, expected As Double)
+            Dim settings As New Global.Aegis.GlobalSettings() With {.ActiveProject = New Global.Aegis.Project()}
+            Dim first As New Global.Aegis.AegisPath({New Point3(0, 0, 0), New Point3(10, 0, 0)}, Color.Red, "Drift", "")
+            Dim second As New Global.Aegis.AegisPath({New Point3(x1, y1, z1), New Point3(x2, y2, z2)}, Color.Blue, "Raise", "")
+            settings.ActiveProject.CADPaths.Add(first)
+            settings.ActiveProject.CADPaths.Add(second)
+            Using form As New Global.Aegis.DistanceBetween2PolylinesForm(settings)
+                DirectCast(form.Controls.Find("ComboBoxEx1", True)(0), ComboBox).SelectedItem = first
+                DirectCast(form.Controls.Find("ComboBoxEx2", True)(0), ComboBox).SelectedItem = second
+                Assert.Equal(String.Format(Global.Aegis.My.Resources.UI_Strings.str_Shortest_distance, expected), form.Controls.Find("LabelX1", True)(0).Text)
+            End Using
         End Sub
 
     End Class
