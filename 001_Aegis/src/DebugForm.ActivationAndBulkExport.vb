@@ -50,7 +50,8 @@ Partial Public Class DebugForm
         ' before it is reused.
         SelectMeshState.getInstance().SelectionSet.Clear()
         SelectMeshState.getInstance().Message = My.Resources.MsgSelectMeshesForExport
-        SelectMeshState.getInstance().DesiredNumberOfMeshes = 1
+        ' -1: any number of meshes; the pick ends with a click on empty space.
+        SelectMeshState.getInstance().DesiredNumberOfMeshes = -1
         _stateManager.BeginEvent(SelectMeshState.getInstance())
         ' get_meshes_for_bulk_export receives the selection when the state ends.
         AddHandler _stateManager.StateEnded, AddressOf get_meshes_for_bulk_export
