@@ -193,8 +193,9 @@ Partial Public Class DebugForm
                     End If
 
                     ' One CSV row per polyline point, so the ring, hole, radius, breakthrough and
-                    ' comments columns repeat for every point of a hole.
-                    myBuilder.AppendFormat(My.Resources.StringDetailCsv, re.Id, hole.Id, pointrounded.x, pointrounded.y, pointrounded.z, hole.Radius, hole.Breakthrough, hole.Comments)
+                    ' comments columns repeat for every point of a hole. Invariant culture keeps the
+                    ' decimal point from turning into the column separator in a comma-decimal locale.
+                    myBuilder.AppendFormat(Globalization.CultureInfo.InvariantCulture, My.Resources.StringDetailCsv, re.Id, hole.Id, pointrounded.x, pointrounded.y, pointrounded.z, hole.Radius, hole.Breakthrough, hole.Comments)
                     myBuilder.AppendLine()
                 Next
             Next
