@@ -222,8 +222,9 @@ Partial Public Class DoubleLogChartControl
             Dim reflectionDistance As Double = Double.PositiveInfinity
             Dim curveDistance As Double = Double.PositiveInfinity
             ' The fitted curve counts only strictly between the borehole wall and the free face.
-            ' When FreeFace is not positive, a positive scaled distance never passes this test.
-            If sdBase < lineSet.DefaultCurve.FreeFace AndAlso sdBase > lineSet.DefaultCurve.SDBoreholeWall Then
+            ' A limit that is not positive (no free face or no borehole wall) bounds nothing, as
+            ' in drawFitCurves.
+            If (Not lineSet.DefaultCurve.FreeFace > 0 OrElse sdBase < lineSet.DefaultCurve.FreeFace) AndAlso (Not lineSet.DefaultCurve.SDBoreholeWall > 0 OrElse sdBase > lineSet.DefaultCurve.SDBoreholeWall) Then
                 curveDistance = System.Math.Abs(cursor.Y - Chart1.ChartAreas("ChartArea1").AxisY.ValueToPixelPosition(curveStress))
             End If
             If ReflectedFitSeries.Points.Count > 1 AndAlso sdBase < lineSet.DefaultCurve.FreeFace Then
@@ -232,8 +233,8 @@ Partial Public Class DoubleLogChartControl
 
             ' Comparing against closestDistance means a later line set replaces an earlier one
             ' only when it is at least as close. Because the test uses equality, a later set wins
-            ' exact ties.
-            If curveDistance = System.Math.Min(System.Math.Min(curveDistance, reflectionDistance), closestDistance) Then
+            ' exact ties. A distance left infinite means that curve does not count here.
+            If curveDistance < Double.PositiveInfinity AndAlso curveDistance = System.Math.Min(System.Math.Min(curveDistance, reflectionDistance), closestDistance) Then
                 ' An empty NameTag selects the primary series, and any other tag selects the
                 ' second series.
                 If lineSet.NameTag = "" Then
@@ -247,7 +248,7 @@ Partial Public Class DoubleLogChartControl
                 ' for the distance shown in the tip.
                 freeFace = -1
                 closestDistance = curveDistance
-            ElseIf reflectionDistance = System.Math.Min(System.Math.Min(curveDistance, reflectionDistance), closestDistance) Then
+            ElseIf reflectionDistance < Double.PositiveInfinity AndAlso reflectionDistance = System.Math.Min(System.Math.Min(curveDistance, reflectionDistance), closestDistance) Then
                 If lineSet.NameTag = "" Then
                     closestStress = reflectionStress
                     closestSeries = ReflectedFitSeries
@@ -260,7 +261,10 @@ Partial Public Class DoubleLogChartControl
             End If
         Next
 
+        ' With no curve counting at the cursor, the last tip is hidden and can't become a marker.
         If closestSeries Is Nothing Then
+            HideToolTipAndCursorY()
+            _pointSeries = Nothing
             Return
         End If
 
