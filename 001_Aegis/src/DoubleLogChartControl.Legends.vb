@@ -206,12 +206,12 @@ Partial Public Class DoubleLogChartControl
             ' Matching FitSeries by reference picks the legend label. Any other series passed in
             ' ends up updating AltFitSeries.
             If sts Is FitSeries Then
-                FitSeries.LegendText = String.Format("Best Fit = {0}{1} @ {2}{3}{4}", {pvaLegend, vbTab, lbl_K, in_k, vbTab, lbl_B, in_b, vbTab})
+                FitSeries.LegendText = String.Format("Best Fit = {0}{1} @ {2}{3}{4}{5}{6}{7}", {pvaLegend, vbTab, lbl_K, in_k, vbTab, lbl_B, in_b, vbTab})
                 FitSeries.IsVisibleInLegend = True
                 Exit Sub
             End If
 
-            AltFitSeries.LegendText = String.Format("Best Fit = {0}{1} @ {2}{3}{4}", {pvaBwLegend, vbTab, lbl_K, in_k, vbTab, lbl_B, in_b, vbTab})
+            AltFitSeries.LegendText = String.Format("Best Fit = {0}{1} @ {2}{3}{4}{5}{6}{7}", {pvaBwLegend, vbTab, lbl_K, in_k, vbTab, lbl_B, in_b, vbTab})
             AltFitSeries.IsVisibleInLegend = True
         End If
 
