@@ -15,6 +15,7 @@ Public Class BlastManagementPlanViewSettingsSection
 
     Public Sub New(gs As GlobalSettings, settings As BlastManagementPlanViewSettings)
         MyBase.New(gs, settings)
+        InitializeComponent()
         _settings = settings
         InitializeControls()
     End Sub

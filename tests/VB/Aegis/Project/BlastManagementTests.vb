@@ -122,16 +122,16 @@ Namespace Aegis.Project
         End Sub
 
         ''' <summary>
-        ''' The ring view page of the blast management window's view settings (btn_rs_view_settings builds it from the
-        ''' window's settings): its charge colouring shows the settings' colouring and follows a change made elsewhere.
+        ''' The blast management window's view settings (btn_rs_view_settings builds them from the window's settings, plan
+        ''' page first): the ring page's charge colouring shows the settings' colouring and follows a change made elsewhere.
         ''' </summary>
         <Fact>
-        Public Sub RingViewSettingsPageShowsAndFollowsTheChargeColouring()
+        Public Sub ViewSettingsShowAndFollowTheRingPagesChargeColouring()
             Dim settings As New Global.Aegis.BlastManagementFormSettings()
             Dim charges = settings.RingViewSettings.ChargeDisplaySettings
             charges.ColoringStyle = Global.Aegis.ChargePolylineDisplaySettings.ColoringType.Shaded
-            Using page As New Global.Aegis.BlastManagementRingViewSettingsSection(New Global.Aegis.GlobalSettings(), settings.RingViewSettings)
-                Dim combo = DirectCast(page.Controls.Find("cbo_charge_color_mode", True).Single(), Global.CalteNor.EnumerationComboBox)
+            Using window = Global.Aegis.BlastManagementSettingsForm.CreatePlanViewSettingsForm(New Global.Aegis.GlobalSettings(), settings)
+                Dim combo = DirectCast(window.Controls.Find("cbo_charge_color_mode", True).Single(), Global.CalteNor.EnumerationComboBox)
                 Assert.Equal(CType(Global.Aegis.ChargePolylineDisplaySettings.ColoringType.Shaded, [Enum]), combo.SelectedEnumValue)
                 charges.ColoringStyle = Global.Aegis.ChargePolylineDisplaySettings.ColoringType.Flat
                 Assert.Equal(CType(Global.Aegis.ChargePolylineDisplaySettings.ColoringType.Flat, [Enum]), combo.SelectedEnumValue)
