@@ -44,13 +44,15 @@ Namespace Aegis.MainWindow
         End Sub
 
         <Fact>
-        Public Sub ManageBlastsOpensOnTheScenariosBlastsAndRingSet()
+        Public Sub ManageBlastsOpensOnTheScenariosBlastsAndRingSetAndItsViewSettings()
             Using window As New RibbonWindow()
                 window.Settings.ActiveProject.ActiveScenario.Blasts.Add(New Global.Aegis.Blast("B1"))
                 Dim form = window.Click(Of Global.Aegis.BlastManagementForm)("btn_manage_blasts")
                 Dim tree = RibbonWindow.Inner(Of DevComponents.AdvTree.AdvTree)(RibbonWindow.Inner(Of Global.Aegis.BlastColorTreeControl)(form))
                 Assert.True(form.Visible)
                 Assert.Equal({"B1", "Stope 1"}, tree.Nodes(0).Nodes.Cast(Of DevComponents.AdvTree.Node)().Select(Function(n) n.Text))
+                DirectCast(form.Controls.Find("rc_calculators", True).Single(), RibbonBar).Items("btn_rs_view_settings").RaiseClick()
+                Assert.True(Application.OpenForms.OfType(Of Global.Aegis.BlastManagementSettingsForm)().Single().Visible)
             End Using
         End Sub
 
