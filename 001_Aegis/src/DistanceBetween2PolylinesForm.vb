@@ -87,15 +87,11 @@ Public Class DistanceBetween2PolylinesForm
                                           second.Points.Min(Function(p) first.CalculateDistance(p)))
         For Each seg1 In first.Segments
             For Each seg2 In second.Segments
-                Dim u = seg1.Vector, v = seg2.Vector, w = seg1.Point - seg2.Point
-                Dim uu = u.dotProduct(u), uv = u.dotProduct(v), vv = v.dotProduct(v)
-                Dim uw = u.dotProduct(w), vw = v.dotProduct(w)
-                ' Parallel segments give no single pair (infinite or NaN parameters); their vertices above
-                ' already give the distance.
-                Dim s = (uv * vw - vv * uw) / (uu * vv - uv * uv)
-                Dim t = (uu * vw - uv * uw) / (uu * vv - uv * uv)
-                If s > 0 AndAlso s < 1 AndAlso t > 0 AndAlso t < 1 Then
-                    shortest = Math.Min(shortest, Point3.distanceBetween(seg1.Point + s * u, seg2.Point + t * v))
+                ' Where the segments' lines pass closest, as distances along each from its first point.
+                ' Parallel segments give no single pair (NaN); their vertices above already give the distance.
+                Dim c = Line.getSkewComponents(seg1, seg2)
+                If c.Item1 > 0 AndAlso c.Item1 < seg1.Length AndAlso c.Item2 > 0 AndAlso c.Item2 < seg2.Length Then
+                    shortest = Math.Min(shortest, Point3.distanceBetween(seg1.getPointAt(c.Item1), seg2.getPointAt(c.Item2)))
                 End If
             Next
         Next
