@@ -358,7 +358,7 @@ Partial Public Class CircleOverlapFigure
         Dim x, y, diameter, markerSize As Integer
 
         numberFormat = String.Format("", New String(If(_displayTrailingZeros, "0"c, "#"c), _displayedDigits))
-        ' Stored lengths and percentages are treated as being in unit 1 and converted to the
+        ' Stored lengths and percentages are treated as metres and fractions and converted to the
         ' chosen display unit.
         value = Length.Convert(_trueSpacing, Length.Unit.Meter, _lengthTargetUnit)
         strSpacing = String.Format("", value.ToString(numberFormat), Length.getName(_lengthTargetUnit))

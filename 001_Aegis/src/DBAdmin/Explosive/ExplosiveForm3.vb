@@ -326,8 +326,8 @@ Partial Public Class ExplosiveForm3
     End Sub
 
     ''' <summary>
-    ''' Char 9 is a tab. The plain copy and the Excel copy both produce tab-separated text, the CSV
-    ''' copy uses semicolons, and none of them adds the date stamp.
+    ''' The plain copy and the Excel copy both produce tab-separated text, the CSV copy uses
+    ''' semicolons, and none of them adds the date stamp.
     ''' </summary>
     Private Sub btn_copy_Click(sender As Object, e As EventArgs) Handles btn_copy.Click
         UUBase.Extensions.StringBuilderExtensions.CopyDataToClipboard(CompileDataToDelimitedFormat(ControlChars.Tab, False))

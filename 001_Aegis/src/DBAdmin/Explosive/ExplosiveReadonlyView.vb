@@ -52,8 +52,7 @@ Public Class ExplosiveReadonlyView
     End Sub
 
     Private Sub OnCopyToExcelClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_copy.Click, btn_copy.CopyExcelClick
-        ' Character 9 is a tab, so both the plain copy click and the Excel entry produce
-        ' tab-separated text.
+        ' Both the plain copy click and the Excel entry produce tab-separated text.
         Dim tsv = SelectedExplosiveView1.CompileDataToDelimitedFormat(ControlChars.Tab, False)
         tsv.CopyDataToClipboard()
     End Sub

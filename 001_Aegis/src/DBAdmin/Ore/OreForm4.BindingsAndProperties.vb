@@ -233,7 +233,7 @@ Partial Public Class OreForm4 : Inherits ChildFormSuperClass : Implements ITabbe
         End Using
     End Sub
     Private Sub btn_copy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_copy.Click
-        ' Char 9 is a tab. Tab-separated text pastes into spreadsheet columns, and the Excel
+        ' Tab-separated text pastes into spreadsheet columns, and the Excel
         ' handler below produces the same output.
         CompileDataToDelimitedFormat(ControlChars.Tab, False).CopyDataToClipboard()
     End Sub
