@@ -322,9 +322,9 @@ Public Class Comparison
     ''' <summary>The share of the union of both breaks that both hold (percent).</summary>
     Public ReadOnly Property MatchPercent As Double
         Get
-            Dim union As Long = Count(IntersectionGrid) + TotalDifferenceCount
+            Dim union As Long = IntersectionCount + TotalDifferenceCount
             If union = 0 Then Return Double.NaN
-            Return 100.0 * Count(IntersectionGrid) / union
+            Return 100.0 * IntersectionCount / union
         End Get
     End Property
 
