@@ -177,7 +177,7 @@ Public Class CostModelSupergrid
                         ' The count includes r itself, so more than one match means another rule
                         ' matches it.
                         isDuplicate = _rules.Where(Function(x) comp.Equals(r, x)).Count > 1
-                        hasNoName = String.IsNullOrWhiteSpace(r.Name) OrElse String.IsNullOrEmpty(r.Name)
+                        hasNoName = String.IsNullOrWhiteSpace(r.Name)
                         ' Cleared first, so a row whose error has gone loses its old message.
                         gr.InfoText = String.Empty
                         If isDuplicate Then gr.InfoText = My.Resources.UI_Strings.str_The_cost_rule_must_have_unique_name
