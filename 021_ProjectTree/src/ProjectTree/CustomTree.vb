@@ -910,7 +910,8 @@ Namespace ProjectTree
             ' Nodes that are not IRenameable get no rename item.
             If TypeOf parentNode IsNot NodeClass.IRenameable Then Return {}
 
-            ' Set up Rename action node command
+            ' Set up Rename action node command. The read-only setting alone decides whether it is
+            ' enabled; the node's AllowRename does not change it.
             renameButton = New ContextMenuItem(Me.ContextMenuBar, ResourceStrings.str_Rename) With {
                 .GroupName = NodeClass.CollectionTreeNode.GROUP_COLOUR,
                 .Image = ResourceImages.rename_16x16.GetMenuImage(Not ReadOnlyMode),
@@ -921,12 +922,6 @@ Namespace ProjectTree
                 .BeginGroup = True
                 .Image = ResourceImages.rename_16x16.GetMenuImage(Not ReadOnlyMode)
             End With
-
-            ' A node that allows renaming gets an enabled item unless the tree is read-only;
-            ' otherwise the read-only setting stands.
-            If DirectCast(parentNode, NodeClass.IRenameable).AllowRename AndAlso Not ReadOnlyMode Then
-                renameButton.Enabled = True
-            End If
 
             ' This only starts the cell edit on the row; the new text is applied when the edit
             ' ends.
