@@ -15,21 +15,7 @@ Partial Public Class CADViewportControl
         If e.OldItems IsNot Nothing Then
             For Each mesh As CADMesh In e.OldItems
                 CADViewport.Entities.Remove(mesh.BlockReference)
-                If GetSectionViewEnabled() Or _workingPlaneLocked Then
-                    ' Walk backwards so RemoveAt(i) does not shift the entries still to be
-                    ' visited.
-                    For i As Integer = _linearPaths.Count - 1 To 0 Step -1
-                        Dim outline As LinearPath = _linearPaths(i)
-                        ' Only outlines whose EntityData is this exact mesh instance are dropped.
-                        ' Outlines of other meshes stay.
-                        If TypeOf (outline.EntityData) Is CADMesh AndAlso CType(outline.EntityData, CADMesh) Is mesh Then
-                            ' The outline's clone (found by its mesh) is taken out of _block and
-                            ' the outline out of the tracking list together, so the two stay in step.
-                            _block.Entities.Remove(_block.Entities.FirstOrDefault(Function(c) c.EntityData Is mesh))
-                            _linearPaths.RemoveAt(i)
-                        End If
-                    Next
-                End If
+                RemoveSectionOutlines(mesh)
                 ' Runs after the block reference has left the scene, so the scene never holds a
                 ' disposed mesh graphic.
                 mesh.disposeDevDeptEntity(CADViewport)
@@ -73,18 +59,31 @@ Partial Public Class CADViewportControl
     Private Sub OnMeshesReset(sender As Object, e As EventArgs)
         For Each mesh As CADMesh In _meshes
             CADViewport.Entities.Remove(mesh.BlockReference)
-            If GetSectionViewEnabled() Or _workingPlaneLocked Then
-                For i As Integer = _linearPaths.Count - 1 To 0 Step -1
-                    Dim outline As LinearPath = _linearPaths(i)
-                    If TypeOf (outline.EntityData) Is CADMesh AndAlso CType(outline.EntityData, CADMesh) Is mesh Then
-                        _block.Entities.Remove(_block.Entities.FirstOrDefault(Function(c) c.EntityData Is mesh))
-                        _linearPaths.RemoveAt(i)
-                    End If
-                Next
-            End If
+            RemoveSectionOutlines(mesh)
             mesh.disposeDevDeptEntity(CADViewport)
         Next
         CADViewport.Invalidate()
+    End Sub
+
+    ''' <summary>
+    ''' While the section view or the locked working plane shows outlines, takes the mesh's
+    ''' outlines out of the tracking list and their clones out of _block.
+    ''' </summary>
+    Private Sub RemoveSectionOutlines(mesh As CADMesh)
+        If GetSectionViewEnabled() Or _workingPlaneLocked Then
+            ' Walk backwards so RemoveAt(i) does not shift the entries still to be visited.
+            For i As Integer = _linearPaths.Count - 1 To 0 Step -1
+                Dim outline As LinearPath = _linearPaths(i)
+                ' Only outlines whose EntityData is this exact mesh instance are dropped. Outlines
+                ' of other meshes stay.
+                If TypeOf (outline.EntityData) Is CADMesh AndAlso CType(outline.EntityData, CADMesh) Is mesh Then
+                    ' The outline's clone (found by its mesh) is taken out of _block and the
+                    ' outline out of the tracking list together, so the two stay in step.
+                    _block.Entities.Remove(_block.Entities.FirstOrDefault(Function(c) c.EntityData Is mesh))
+                    _linearPaths.RemoveAt(i)
+                End If
+            Next
+        End If
     End Sub
 #End Region
 
