@@ -311,7 +311,7 @@ Namespace Common.BindingComponents
         If (tempValue >= MinimumValue AndAlso tempValue <= MaximumValue) Then
           ' Remembered so that a later rejected entry can be reverted to it.
           last_text_change = Text
-          Value = ConvertToBase(ParsedValue(Text))
+          Value = tempValue
         Else
           RevertOnChangedFalse()
           e.Cancel = True
