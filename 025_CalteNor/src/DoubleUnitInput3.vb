@@ -1171,7 +1171,7 @@ Partial Public Class DoubleUnitInput3
 
         'This adjustment allows faster determination of change without comparing double values, especially for 
         'double that can be NaN
-        isValueChanged = Not (BaseValue = _initialValue OrElse (Double.IsNaN(BaseValue) AndAlso Double.IsNaN(_initialValue)))
+        isValueChanged = Not DoubleEquals(BaseValue, _initialValue, 0.0)
 
         ' isValueChanged above is an exact comparison, so an initial value that was clamped counts
         ' as changed. The highlight applies when the box shows empty, or when the value is
