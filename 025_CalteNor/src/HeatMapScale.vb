@@ -189,9 +189,10 @@ Public Class HeatMapScale
                 For j As Integer = 0 To max_j
                     ' Labels are evenly spaced from MinValue at the bottom to MaxValue at the top.
                     ' For example, 0 to 100 with 5 labels gives 0, 25, 50, 75 and 100.
-                    Dim value_at_height As Double = min_value + If(number_of_labels > 1, j / (number_of_labels - 1), 0.0) * (max_value - MinValue)
+                    Dim fraction As Double = If(number_of_labels > 1, j / (number_of_labels - 1), 0.0)
+                    Dim value_at_height As Double = min_value + fraction * (max_value - MinValue)
 
-                    Dim label_y As Integer = slider_rect.Bottom - If(Me.number_of_labels > 1, j / (Me.number_of_labels - 1), 0.0) * slider_rect.Height
+                    Dim label_y As Integer = slider_rect.Bottom - fraction * slider_rect.Height
                     g.DrawSafeLine(If(Enabled, Pens.Black, Pens.Gray), slider_rect.Right, label_y, slider_rect.Right + 2, label_y)
 
                     Dim label_text As String = value_at_height.ToString("")
