@@ -99,15 +99,16 @@ Public Class BasicRowContextMenu
                 End If
             Next
 
-            Me._paste_cells.Enabled = ((grid_panel.SelectedRowCount > 0) OrElse (grid_panel.SelectedCellCount > 0)) OrElse (grid_panel.SelectedRowCount > 0)
-            ' Paste and copy end up enabled whenever at least one row or cell is selected; clear and
+            Dim has_selection As Boolean = (grid_panel.SelectedRowCount > 0) OrElse (grid_panel.SelectedCellCount > 0)
+            ' Paste and copy are enabled whenever at least one row or cell is selected; clear and
             ' cut also need a selection with no read-only cell.
-            Me._clear_cells.Enabled = can_clear_cells AndAlso ((grid_panel.SelectedRowCount > 0) OrElse (grid_panel.SelectedCellCount > 0))
-            Me._cut_cells.Enabled = can_clear_cells AndAlso ((grid_panel.SelectedRowCount > 0) OrElse (grid_panel.SelectedCellCount > 0))
-            Me._copy_cells.Enabled = ((can_clear_cells AndAlso (grid_panel.SelectedRowCount > 0)) OrElse (grid_panel.SelectedCellCount > 0)) OrElse (grid_panel.SelectedRowCount > 0)
+            Me._paste_cells.Enabled = has_selection
+            Me._clear_cells.Enabled = can_clear_cells AndAlso has_selection
+            Me._cut_cells.Enabled = can_clear_cells AndAlso has_selection
+            Me._copy_cells.Enabled = has_selection
 
             ' Delete is offered for a cells-only selection as well as for selected rows.
-            Me._delete_row_button.Enabled = (grid_panel.SelectedRowCount > 0) OrElse (grid_panel.SelectedCellCount > 0)
+            Me._delete_row_button.Enabled = has_selection
             ' Moving needs exactly one selected row, so zero or several rows disable both move
             ' buttons.
             Me._row_move_down.Enabled = grid_panel.SelectedRowCount = 1
