@@ -137,7 +137,7 @@ Public Class LengthControlWithUnit
     Private Sub PrepareDecimalFormat()
         ' Builds digits plus unit, e.g. 2 digits with the target unit "m" gives "0.## m", or "0.00 m"
         ' with trailing zeros.
-        DisplayFormat = String.Format("0{0} {1}", If(_displayedDigits > 0, "." & New String(If(_displayTrailingZeros, "0"c, "#"c), _displayedDigits), ""), If(_displayBaseUnits, UnitConverter.BaseUnit, UnitConverter.TargetUnit))
+        DisplayFormat = String.Format("0{0} {1}", If(_displayedDigits > 0, "." & New String(If(_displayTrailingZeros, "0"c, "#"c), _displayedDigits), ""), Unit)
     End Sub
 
 #End Region
