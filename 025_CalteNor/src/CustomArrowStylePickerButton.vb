@@ -271,9 +271,7 @@ Public Class CustomArrowStylePickerButton
     ''' Replaces the preview image and disposes the one it replaces.
     ''' </summary>
     Private Sub UpdatePreviewImage()
-        Dim oldImage As Image = Me.Image
-        Me.Image = Me.SelectedColorImage()
-        If oldImage IsNot Nothing Then oldImage.Dispose()
+        ReplaceImage(Me, Me.SelectedColorImage())
     End Sub
 
     Public Sub SetupControl()

@@ -236,9 +236,7 @@ Public Class CustomColorPickerButton
                     g.DrawRectangle(p, 0, 0, (imageWidth - 1), (imageHeight - 1))
                 End If
             End Using
-            Dim oldImage As Image = MyBase.Image
-            MyBase.Image = img
-            If oldImage IsNot Nothing Then oldImage.Dispose()
+            ReplaceImage(Me, img)
         End If
     End Sub
 

@@ -197,9 +197,7 @@ Public Class CustomFillStylePickerButton
     End Function
 
     Private Sub UpdateSelectionImage()
-        Dim oldImage As Image = Me.Image
-        Me.Image = Me.SelectedColorImage()
-        If oldImage IsNot Nothing Then oldImage.Dispose()
+        ReplaceImage(Me, Me.SelectedColorImage())
     End Sub
 
     ''' <summary>

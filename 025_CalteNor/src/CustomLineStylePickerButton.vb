@@ -319,9 +319,7 @@ Imports System.ComponentModel
     End Sub
 
     Public Sub UpdateSelectionImage()
-        Dim oldImage As System.Drawing.Image = Me.Image
-        Me.Image = SelectedColorImage()
-        If oldImage IsNot Nothing Then oldImage.Dispose()
+        ReplaceImage(Me, SelectedColorImage())
     End Sub
 
     Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)

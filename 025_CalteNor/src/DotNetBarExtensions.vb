@@ -85,6 +85,16 @@ Public Module DotNetBarExtensions
         End If
     End Sub
 
+    ''' <summary>
+    ''' Shows image on the button and disposes the image it replaces, so a picker button that
+    ''' redraws its preview on every change does not leave the old bitmaps to the finalizer.
+    ''' </summary>
+    Public Sub ReplaceImage(button As d.ButtonX, image As System.Drawing.Image)
+        Dim oldImage As System.Drawing.Image = button.Image
+        button.Image = image
+        If oldImage IsNot Nothing Then oldImage.Dispose()
+    End Sub
+
     Public Sub SetGroupBeginForGroupName(topMenu As d.ButtonItem)
         If topMenu Is Nothing OrElse topMenu.SubItems.Count = 0 Then Return
         ' Items that are not ContextMenuItem count as the Common group. Seeding from the first
