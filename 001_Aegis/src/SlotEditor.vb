@@ -699,8 +699,8 @@ Partial Public Class SlotEditor
     ''' <summary>
     ''' Handles changes of the diameter text in the context menu
     ''' </summary>
-    ''' <param name="a"></param>
-    ''' <param name="b"></param>
+    ''' <param name="sender"></param>
+    ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub _ctxUnloadedDiaChanged(sender As Object, e As EventArgs)
         Dim result As Double = Double.NaN
