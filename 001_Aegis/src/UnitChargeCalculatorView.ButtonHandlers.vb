@@ -178,7 +178,7 @@ Partial Public Class UnitChargeCalculatorView
     End Sub
 
     Private Sub CopyAsTSV_Click(sender As Object, e As EventArgs) Handles btn_copy.Click, btn_copy.CopyExcelClick
-        ' Character 9 is a tab. The Excel copy uses the same tab-separated text.
+        ' Tab-separated, and the Excel copy uses the same tab-separated text.
         Copy(ControlChars.Tab)
     End Sub
 

@@ -331,7 +331,7 @@ Partial Public Class VODPatternCalculatorForm
     End Sub
 
     Private Sub CopyData(sender As Object, e As EventArgs) Handles btn_copy.Click
-        ' Character 9 is the tab, which spreadsheet paste splits into columns.
+        ' Tab-separated, which spreadsheet paste splits into columns.
         StringBuilderExtensions.CopyDataToClipboard(CompileDataToDelimitedFormat(ControlChars.Tab, False))
     End Sub
 
