@@ -1058,11 +1058,12 @@ Public NotInheritable Class RingViewDrawer
 
         g.SmoothingMode = SmoothingMode.HighQuality
 
+        Dim angle_rounding As New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.RoundToNearest, 10.0 ^ (-hole_angle_rounding_precision))
+
         For Each hole_tuple As Tuple(Of PolylineF, Single) In holes
             Dim hp() As PointF = hole_tuple.Item1.Points.ToArray
             transformation_matrix.TransformPoints(hp)
             Dim Hole As UUBase.Common.Core.Hole = DirectCast(hole_tuple.Item1.AssociatedObject, UUBase.Common.Core.Hole)
-            Dim angle_rounding As New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.RoundToNearest, 10.0 ^ (-hole_angle_rounding_precision))
             hole_angle_text = String.Format("{0}", rotation_convention.ConvertRotationRadianToRotationFormat(UUBase.Common.Core.HoleExtensions.CalculateRotationAngle(Hole), False, angle_rounding, False))
 
             If hp(0).X > hp(1).X Then
