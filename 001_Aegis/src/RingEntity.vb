@@ -808,11 +808,12 @@ Public Class RingEntity
         If Not _pivotingRegionIsManual AndAlso Not Double.IsNaN(value) Then
             If trueBurden Then
                 'Immediate attempt to update the distance in two dimensions (instead of on reload)
-                If RingsetActions.GetNextRing(Me.RingSet, Me) Is Nothing Then Return
+                Dim nextRing = RingsetActions.GetNextRing(Me.RingSet, Me)
+                If nextRing Is Nothing Then Return
                 Dim referenceLineToNextRing As New Line(ReferencePoint, New Vector3(Me.getPlane().normal.x, Me.getPlane().normal.y, 0))
                 ' The helper line follows the plane normal with z set to zero, so the burden is
                 ' measured in plan.
-                Dim nextDrillPlanePoint As Point3 = Intersections.LineIntersectionPoint(RingsetActions.GetNextRing(Me.RingSet, Me).getPlane(), referenceLineToNextRing)
+                Dim nextDrillPlanePoint As Point3 = Intersections.LineIntersectionPoint(nextRing.getPlane(), referenceLineToNextRing)
                 ' The new position is taken with getPointAt(value) on the line from the next
                 ' ring's crossing back through ReferencePoint. A plane parallel to this ring
                 ' through that point is then intersected with the reference line, and the crossing
@@ -866,10 +867,11 @@ Public Class RingEntity
         If Not _pivotingRegionIsManual AndAlso Not Double.IsNaN(value) Then
             If trueBurden Then
                 If ReferencePoint IsNot Nothing AndAlso getPlane() IsNot Nothing Then
-                    If RingsetActions.GetPreviousRing(Me.RingSet, Me) Is Nothing OrElse (RingsetActions.GetPreviousRing(Me.RingSet, Me).getPlane()) Is Nothing Then Return
+                    Dim previous_ring = RingsetActions.GetPreviousRing(Me.RingSet, Me)
+                    If previous_ring Is Nothing OrElse previous_ring.getPlane() Is Nothing Then Return
                     'Immediate attempt to update the distance in two dimensions (instead of on reload)
                     Dim referenceLineToPreviousRing As New Line(ReferencePoint, New Vector3(Me.getPlane().normal.x, Me.getPlane().normal.y, 0))
-                    Dim previousDrillPlanePoint As Point3 = Intersections.LineIntersectionPoint(RingsetActions.GetPreviousRing(Me.RingSet, Me).getPlane(), referenceLineToPreviousRing)
+                    Dim previousDrillPlanePoint As Point3 = Intersections.LineIntersectionPoint(previous_ring.getPlane(), referenceLineToPreviousRing)
                     Dim desiredRingPoint As Point3 = New Line(previousDrillPlanePoint, ReferencePoint).getPointAt(value)
 
                     Dim plane As New Plane3(desiredRingPoint, Me.getPlane().normal)

@@ -106,12 +106,13 @@ Public Module RingEntityExtensions
         If Double.IsNaN(value) Then Return
 
         If trueBurden Then
-            If re.ReferencePoint Is Nothing OrElse re.getPlane() Is Nothing OrElse GetPreviousRing(re) Is Nothing OrElse GetPreviousRing(re).getPlane() Is Nothing Then Return
+            Dim previousRing As RingEntity = GetPreviousRing(re)
+            If re.ReferencePoint Is Nothing OrElse re.getPlane() Is Nothing OrElse previousRing Is Nothing OrElse previousRing.getPlane() Is Nothing Then Return
 
             ' The normal's z is dropped, so the true burden is measured horizontally from this
             ' ring's reference point to the neighbouring plane.
             Dim perpendicularLine As New Line(re.ReferencePoint, New Vector3(re.getPlane().normal.x, re.getPlane().normal.y, 0))
-            Dim intersectionPoint As Point3 = Intersections.LineIntersectionPoint(GetPreviousRing(re).getPlane(), perpendicularLine)
+            Dim intersectionPoint As Point3 = Intersections.LineIntersectionPoint(previousRing.getPlane(), perpendicularLine)
 
             ' Take the point lying 'value' along the line from the neighbour's plane toward this
             ' ring's reference point. A plane parallel to this ring through that point meets the
@@ -148,9 +149,10 @@ Public Module RingEntityExtensions
         If Double.IsNaN(value) Then Return
 
         If trueBurden Then
-            If GetNextRing(re) Is Nothing Then Return
+            Dim nextRing As RingEntity = GetNextRing(re)
+            If nextRing Is Nothing Then Return
             Dim perpendicularLine As New Line(re.ReferencePoint, New Vector3(re.getPlane().normal.x, re.getPlane().normal.y, 0))
-            Dim intersectionPoint As Point3 = Intersections.LineIntersectionPoint(GetNextRing(re).getPlane(), perpendicularLine)
+            Dim intersectionPoint As Point3 = Intersections.LineIntersectionPoint(nextRing.getPlane(), perpendicularLine)
 
             Dim nextRingPerpendicualrPlane As New Plane3(New Line(intersectionPoint, re.ReferencePoint).getPointAt(value), re.getPlane().normal)
 
