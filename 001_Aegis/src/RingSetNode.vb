@@ -111,7 +111,7 @@ Public Class RingSetNode
             Dim lineNode As New RingSetReferenceLineNode(RingSet.ReferenceLine, _project, RingSet)
             ' A reference line that is also one of the project's polylines keeps its own
             ' visibility. Only a line owned by this set takes the node's state.
-            If _project Is Nothing OrElse Not _project.ContainsPolyline(RingSet.ReferenceLine) Then
+            If OwnsReferenceLine() Then
                 lineNode.Visible = Visible
             End If
             add(lineNode)
@@ -188,13 +188,21 @@ Public Class RingSetNode
             ' Hiding or showing the set also hides or shows a reference line owned by this set,
             ' and Update redraws the node.
             RingSet.Visible = value
-            If RingSet.ReferenceLine IsNot Nothing AndAlso (_project Is Nothing OrElse Not _project.ContainsPolyline(RingSet.ReferenceLine)) Then
+            If RingSet.ReferenceLine IsNot Nothing AndAlso OwnsReferenceLine() Then
                 RingSet.ReferenceLine.Visible = value
             End If
             Update()
 
         End Set
     End Property
+
+    ''' <summary>
+    ''' True when the set's reference line is not also one of the project's polylines (or there
+    ''' is no project), so the line follows this node's visibility.
+    ''' </summary>
+    Private Function OwnsReferenceLine() As Boolean
+        Return _project Is Nothing OrElse Not _project.ContainsPolyline(RingSet.ReferenceLine)
+    End Function
 
     Public Overrides Sub Delete()
         Delete(True)
