@@ -164,7 +164,7 @@ Public Class ScenarioCostsSuperGrid
             CostColumn = New GridColumn(My.Resources.UI_Strings.str_Cost1)
             ' The header shows the currency symbol, or none while SelectedCost or its
             ' AppliedCostModel is not set.
-            CostColumn.HeaderText = String.Format(My.Resources.UI_Strings.str_Cost, If(SelectedCost Is Nothing OrElse SelectedCost.AppliedCostModel Is Nothing, String.Empty, SelectedCost.AppliedCostModel.CurrencySymbol))
+            CostColumn.HeaderText = String.Format(My.Resources.UI_Strings.str_Cost, CurrencySymbolOrEmpty())
             CostColumn.DataPropertyName = "CostRate"
             CostColumn.ResizeMode = ColumnResizeMode.MoveFollowingElements
             CostColumn.EditorType = GetType(DevComponents.DotNetBar.SuperGrid.GridTextBoxXEditControl)
@@ -183,7 +183,7 @@ Public Class ScenarioCostsSuperGrid
             TotalColumn = New GridColumn(My.Resources.UI_Strings.str_Total)
             ' Same as the Cost header: the symbol is shown only when SelectedCost and its
             ' AppliedCostModel are set.
-            TotalColumn.HeaderText = String.Format(My.Resources.UI_Strings.str_Total1, If(SelectedCost Is Nothing OrElse SelectedCost.AppliedCostModel Is Nothing, String.Empty, SelectedCost.AppliedCostModel.CurrencySymbol))
+            TotalColumn.HeaderText = String.Format(My.Resources.UI_Strings.str_Total1, CurrencySymbolOrEmpty())
             ' Filtering on Total is turned off; totals are derived values.
             TotalColumn.EnableFiltering = Style.Tbool.False
             TotalColumn.DataPropertyName = "TotalCostOfItem"
@@ -458,7 +458,7 @@ Public Class ScenarioCostsSuperGrid
         End Using
         Dim rowLostWidth As Integer = siz.Width
 
-        Dim cmSymbol As String = If(CostModelAppliedToScenario Is Nothing OrElse CostModelAppliedToScenario.AppliedCostModel Is Nothing, String.Empty, CostModelAppliedToScenario.AppliedCostModel.CurrencySymbol)
+        Dim cmSymbol As String = CurrencySymbolOrEmpty()
         ' The taller footer leaves room for the 48px error image and the longer warning text.
         StromaGrid1.SuperGridControl1.PrimaryGrid.Footer.RowHeight = If(hasErrors, 125, 50)
         StromaGrid1.SuperGridControl1.PrimaryGrid.DefaultVisualStyles.FooterStyles.Default.Image = If(hasErrors, My.Resources.error_red_48x48, Nothing)
@@ -546,6 +546,15 @@ Public Class ScenarioCostsSuperGrid
     End Function
 
     Private SelectedCost As ScenarioCosts
+
+    ''' <summary>
+    ''' The applied cost model's currency symbol, or an empty string while SelectedCost or its
+    ''' AppliedCostModel is not set.
+    ''' </summary>
+    Private Function CurrencySymbolOrEmpty() As String
+        Return If(SelectedCost Is Nothing OrElse SelectedCost.AppliedCostModel Is Nothing, String.Empty, SelectedCost.AppliedCostModel.CurrencySymbol)
+    End Function
+
     Public Property CostModelAppliedToScenario As ScenarioCosts
         Get
             Return SelectedCost
