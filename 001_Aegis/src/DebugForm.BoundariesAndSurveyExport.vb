@@ -81,7 +81,7 @@ Partial Public Class DebugForm
             For Each point In forceCastFromCadToAegisPath.points
                 ' Format slot 0 is a tab used as the separator, so every point of one path sits on
                 ' a single line, which AppendLine then ends.
-                myBuilder.AppendFormat("{1}, {2}, {3}{0}", vbTab, point.x, point.y, point.z)
+                myBuilder.AppendFormat(Globalization.CultureInfo.InvariantCulture, "{1}, {2}, {3}{0}", vbTab, point.x, point.y, point.z)
             Next
             myBuilder.AppendLine()
         Next
