@@ -59,10 +59,13 @@ Partial Public Class Main
                                 ' 3. Now delete the ring set
                                 myu.ActiveProject.ActiveScenario.RingSets.Remove(mySelectedRingSet)
 
+                                myu.ActiveProject.IsDirty = True
+
+                                Save()
+
                             End If
 
-                            ' Both OK and Cancel return here, so on this path IsDirty is not set
-                            ' and Save is not called below.
+                            ' Both OK and Cancel return here; Cancel leaves the project as it was.
                             Return
 
                         End If

@@ -84,6 +84,26 @@ Namespace Aegis.MainWindow
         End Sub
 
         <Fact>
+        Public Sub DeletingARingSetTiedToABlastRemovesBothAndMarksTheProjectChanged()
+            Using window As New RibbonWindow()
+                Dim project = window.Settings.ActiveProject
+                Dim blast As New Global.Aegis.Blast("B1")
+                project.ActiveScenario.Blasts.Add(blast)
+                window.RingSet.RingEntities(0).Ring.Holes(0).Charges(0).BlastId = blast.Index
+                project.IsDirty = False
+                ' Yes to deleting the ring set, then OK to deleting its blast with it.
+                Dim answer = Function(button As String) ModalDialogs.Answer(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Controls.OfType(Of Button)().Any(Function(b) b.Text.Contains(button)),
+                                                                            Sub(message) message.Controls.OfType(Of Button)().Single(Function(b) b.Text.Contains(button)).PerformClick())
+                Using yes = answer("Yes"), ok = answer("OK")
+                    window.Item(Of ButtonItem)("deleteRingSetButton").RaiseClick()
+                End Using
+                Assert.Empty(project.ActiveScenario.Blasts)
+                Assert.DoesNotContain(window.RingSet, project.ActiveScenario.RingSets)
+                Assert.True(project.IsDirty)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub LoadingRulesOpenOnTheActiveRingsParameters()
             Using window As New RibbonWindow()
                 Dim form = window.Click(Of Global.Aegis.ChangeLoadingParameters)("chargeParameters2Button")
