@@ -16,6 +16,7 @@ Partial Public Class PointProperties
         point_properties_view_model = New PointPropertiesViewModel(point)
         txtb_name.DataBindings.Add("Text", point_properties_view_model, NameOf(PointPropertiesViewModel.PointName), False, DataSourceUpdateMode.OnPropertyChanged)
         SwitchButtonVisible.DataBindings.Add("Value", point_properties_view_model, NameOf(PointPropertiesViewModel.Visible), False, DataSourceUpdateMode.OnPropertyChanged)
+        AnnotatedPointEditorPanel1.Setup(point_properties_view_model.ReportStyle)
         SetupRightClickCopyOnControls()
     End Sub
 

@@ -24,6 +24,7 @@ Public Class PointPropertiesViewModel
         _unedited = p_asset
         _edited = p_asset.AClone(True)
         _pointIsInReport = pointIsInReport
+        ReadAsset(p_asset)
     End Sub
 
     'This constructor is really just for the project tree use case. We can all the PointAssets tags as one property using the descriptive tag. There's only so many ways we can
@@ -32,6 +33,23 @@ Public Class PointPropertiesViewModel
         _unedited = p_asset
         _edited = p_asset.AClone
         _pointIsInReport = False
+        ReadAsset(p_asset)
+    End Sub
+
+    ''' <summary>The form starts from the asset's values; its report style is edited in a copy.</summary>
+    Private Sub ReadAsset(p_asset As Assets.PointAsset)
+        _pointName = p_asset.Name
+        _pointVisibility = p_asset.Visible
+        _designColor = p_asset.Color
+        _x = p_asset.PointX
+        _y = p_asset.PointY
+        _z = p_asset.PointZ
+        _xString = _x.ToString()
+        _yString = _y.ToString()
+        _zString = _z.ToString()
+        _importDateString = p_asset.ImportDate.ToString()
+        _sourceFileString = p_asset.SourceFile
+        _reportStyle = p_asset.ReportDisplayStyle.Clone()
     End Sub
 
     Private _pointName As String
@@ -62,8 +80,8 @@ Public Class PointPropertiesViewModel
             Return _pointVisibility
         End Get
         Set
-            ' The field starts at False, so setting False first raises no event and leaves the
-            ' copy unchanged.
+            ' The field starts at the asset's value, so setting that value raises no event and
+            ' leaves the copy unchanged.
             If _pointVisibility <> Value Then
                 _pointVisibility = Value
                 If _edited IsNot Nothing Then _edited.Visible = _pointVisibility

@@ -151,6 +151,22 @@ Namespace Aegis.Forms
         End Sub
 
         <Fact>
+        Public Sub PointPropertiesShowThePointsNameAndVisibilityAndCloseOnOk()
+            Dim settings As New Global.Aegis.GlobalSettings()
+            settings.ActiveProject = New AegisProject()
+            Dim point As New Global.calmeZo.Aegis.UI.Assets.PointAsset("P1", 1, 2, 3, "stope4.dm", "stope4")
+            settings.ActiveProject.PointAssets.Add(point)
+            Using form As New Global.Aegis.Forms.Properties_Forms.PointProperties(settings, point)
+                form.Show()
+                Application.DoEvents()
+                Assert.Equal("P1", form.Controls.Find("txtb_name", True).Single().Text)
+                Assert.True(DirectCast(form.Controls.Find("SwitchButtonVisible", True).Single(), DevComponents.DotNetBar.Controls.SwitchButton).Value)
+                DirectCast(form.Controls.Find("btn_ok", True).Single(), DevComponents.DotNetBar.ButtonX).PerformClick()
+                Assert.True(form.IsDisposed)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub ExceptionKeptInAFileIsReadBack()
             Dim handler As Global.Aegis.Common.ExceptionHandler
             Try
