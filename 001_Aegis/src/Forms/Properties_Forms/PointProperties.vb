@@ -9,7 +9,7 @@ Partial Public Class PointProperties
 
     Private yes_to_all As Boolean
 
-    ''' <summary>The properties of one point of the project tree; edits go to a copy, applied at OK.</summary>
+    ''' <summary>The properties of one point of the project tree; edits go to the point, taken back unless OK closes.</summary>
     Public Sub New(globalSettings As GlobalSettings, point As calmeZo.Aegis.UI.Assets.PointAsset)
         MyBase.New(globalSettings)
         InitializeComponent()

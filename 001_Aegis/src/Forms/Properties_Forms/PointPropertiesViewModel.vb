@@ -6,7 +6,7 @@ Imports UUBase.Common.ObjectStyles
 
 Namespace Forms.Properties_Forms
 ''' <summary>
-''' Edits go only to a clone. The asset passed in stays untouched, so PointHasChanged can compare
+''' Edits go to the asset passed in. A clone keeps it as it was, so PointHasChanged can compare
 ''' against it and Revert can copy from it.
 ''' </summary>
 Public Class PointPropertiesViewModel
@@ -21,8 +21,8 @@ Public Class PointPropertiesViewModel
     ''' and never marks the point as in a report.
     ''' </summary>
     Public Sub New(p_asset As Assets.PointAsset, pointIsInReport As Boolean)
-        _unedited = p_asset
-        _edited = p_asset.AClone(True)
+        _edited = p_asset
+        _unedited = p_asset.AClone(True)
         _pointIsInReport = pointIsInReport
         ReadAsset(p_asset)
     End Sub
@@ -30,8 +30,8 @@ Public Class PointPropertiesViewModel
     'This constructor is really just for the project tree use case. We can all the PointAssets tags as one property using the descriptive tag. There's only so many ways we can
     'store metadata and we want to expose as few ways as necessary (preferably just one way) to the user.
     Sub New(p_asset As Assets.PointAsset)
-        _unedited = p_asset
-        _edited = p_asset.AClone
+        _edited = p_asset
+        _unedited = p_asset.AClone
         _pointIsInReport = False
         ReadAsset(p_asset)
     End Sub
@@ -65,7 +65,7 @@ Public Class PointPropertiesViewModel
         Set
             If Not String.Equals(_pointName, Value) Then
                 _pointName = Value
-                ' Nothing is stored and announced here but not pushed, so the copy keeps its
+                ' Nothing is stored and announced here but not pushed, so the asset keeps its
                 ' previous name.
                 If _pointName IsNot Nothing Then _edited.Name = _pointName
                 Onpropertychanged(NameOf(PointName))
@@ -81,7 +81,7 @@ Public Class PointPropertiesViewModel
         End Get
         Set
             ' The field starts at the asset's value, so setting that value raises no event and
-            ' leaves the copy unchanged.
+            ' leaves the asset unchanged.
             If _pointVisibility <> Value Then
                 _pointVisibility = Value
                 If _edited IsNot Nothing Then _edited.Visible = _pointVisibility
@@ -110,7 +110,7 @@ Public Class PointPropertiesViewModel
     'Though we show the Descriptive Tags in the Advanced tab, we're going to send the tags directly to the edited asset.
     Public ReadOnly Property DescriptiveTags As List(Of String)
         Get
-            ' This is the copy's own list. Changes made through it go straight to the copy and
+            ' This is the asset's own list. Changes made through it go straight to the asset and
             ' raise no PropertyChanged.
             Return _edited.DescriptiveTags
         End Get
@@ -206,9 +206,9 @@ Public Class PointPropertiesViewModel
         _edited.Name = _unedited.Name
         _edited.Visible = _unedited.Visible
         _edited.Color = _unedited.Color
-        ' Load copies into the copy's existing style object rather than replacing it.
+        ' Load copies into the asset's existing style object rather than replacing it.
         _edited.ReportDisplayStyle.Load(_unedited.ReportDisplayStyle)
-        ' A new list keeps the copy from sharing the original's tag list.
+        ' A new list keeps the asset from sharing the clone's tag list.
         _edited.DescriptiveTags = New List(Of String)(_unedited.DescriptiveTags)
         'No need to run ApplyUnAppliedChanges.
     End Sub

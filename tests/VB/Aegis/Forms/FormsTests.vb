@@ -167,6 +167,21 @@ Namespace Aegis.Forms
         End Sub
 
         <Fact>
+        Public Sub PointRenamedInItsPropertiesKeepsTheNameTypedOnOk()
+            Dim settings As New Global.Aegis.GlobalSettings()
+            settings.ActiveProject = New AegisProject()
+            Dim point As New Global.calmeZo.Aegis.UI.Assets.PointAsset("P1", 1, 2, 3, "stope4.dm", "stope4")
+            settings.ActiveProject.PointAssets.Add(point)
+            Using form As New Global.Aegis.Forms.Properties_Forms.PointProperties(settings, point)
+                form.Show()
+                Application.DoEvents()
+                form.Controls.Find("txtb_name", True).Single().Text = "Survey mark"
+                DirectCast(form.Controls.Find("btn_ok", True).Single(), DevComponents.DotNetBar.ButtonX).PerformClick()
+                Assert.Equal("Survey mark", point.Name)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub ExceptionKeptInAFileIsReadBack()
             Dim handler As Global.Aegis.Common.ExceptionHandler
             Try
