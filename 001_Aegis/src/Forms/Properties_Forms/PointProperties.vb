@@ -9,13 +9,14 @@ Partial Public Class PointProperties
 
     Private yes_to_all As Boolean
 
-    ''' <summary>The properties of one point of the project tree; edits go to a copy, applied at OK.</summary>
+    ''' <summary>The properties of one point of the project tree; edits go to the point, taken back unless OK closes.</summary>
     Public Sub New(globalSettings As GlobalSettings, point As calmeZo.Aegis.UI.Assets.PointAsset)
         MyBase.New(globalSettings)
         InitializeComponent()
         point_properties_view_model = New PointPropertiesViewModel(point)
         txtb_name.DataBindings.Add("Text", point_properties_view_model, NameOf(PointPropertiesViewModel.PointName), False, DataSourceUpdateMode.OnPropertyChanged)
         SwitchButtonVisible.DataBindings.Add("Value", point_properties_view_model, NameOf(PointPropertiesViewModel.Visible), False, DataSourceUpdateMode.OnPropertyChanged)
+        AnnotatedPointEditorPanel1.Setup(point_properties_view_model.ReportStyle)
         SetupRightClickCopyOnControls()
     End Sub
 
