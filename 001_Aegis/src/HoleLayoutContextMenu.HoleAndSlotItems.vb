@@ -125,7 +125,6 @@ Partial Public Class HoleLayoutContextMenu
                 .Image = My.Resources.drill_settings_16x16
         }
         drillingParametersItem.SubItems.AddRange(New BaseItem() {holeDiameterItem, ignoreContactItem, extendToBreakthroughItem, moreParametersItem})
-        parent.SubItems.Add(drillingParametersItem)
 
         loadingParametersItem = New ContextMenuItem(itemsMenuBar, My.Resources.UI_Strings.str_Loading_Parameters) With {
                 .GroupName = cMenuGroupNameHole,

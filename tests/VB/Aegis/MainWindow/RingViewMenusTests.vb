@@ -1,0 +1,42 @@
+Imports System.Reflection
+Imports DevComponents.DotNetBar
+Imports UUBase.Common.Core
+
+Namespace Aegis.MainWindow
+
+    ''' <summary>The ring view's right-click menus, on the ribbon window's first ring (holes 10 m long up from x = 0, 2 and 4 m).</summary>
+    Public Class RingViewMenusTests
+
+        Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
+        Private Shared Function RingView(window As RibbonWindow) As Global.Aegis.HoleLayoutControl
+            window.Item(Of ButtonItem)("DisplayRingSectionViewButton").RaiseClick()
+            Application.DoEvents()
+            Dim view = RibbonWindow.Inner(Of Global.Aegis.HoleLayoutControl)(window.Main)
+            view.Refresh()
+            Return view
+        End Function
+
+        ''' <summary>A right click in the ring view at a point of the ring; the menu it opens.</summary>
+        Private Shared Function RightClick(view As Global.Aegis.HoleLayoutControl, at As Global.UUBase.Common.Math.Geometry.Point3) As Global.Aegis.HoleLayoutContextMenu
+            Dim screen = Point.Round(view.Renderer.Viewport.Model2DToScreen(view.Renderer.To2d(at)))
+            GetType(Control).GetMethod("OnMouseClick", Flags).Invoke(view, {New MouseEventArgs(MouseButtons.Right, 1, screen.X, screen.Y, 0)})
+            Dim bar = DirectCast(view.GetType().GetProperty("ContextMenuBar1", Flags Or BindingFlags.Public).GetValue(view), ContextMenuBar)
+            Return bar.Items.OfType(Of Global.Aegis.HoleLayoutContextMenu)().Last()
+        End Function
+
+        <Fact>
+        Public Sub TheMenuOfASelectedHoleHoldsEachOfItsEntriesOnce()
+            Using window As New RibbonWindow()
+                Dim view = RingView(window)
+                Dim hole = window.RingSet.RingEntities(0).Ring.Holes(1)
+                Dim menu = RightClick(view, hole.Polyline.getPointAt(5.0))
+                Assert.Same(hole, window.RingSet.RingEntities(0).SelectedHole)
+                Dim entries = menu.SubItems.Cast(Of BaseItem)().ToList()
+                Assert.Equal(entries.Count, entries.Distinct().Count())
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace
