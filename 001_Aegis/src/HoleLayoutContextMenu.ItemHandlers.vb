@@ -62,6 +62,12 @@ Partial Public Class HoleLayoutContextMenu
 
         Dim primer As PrimingPoint = PrimingPointOfItem(sender)
 
+        ' A charge in a blast keeps its only priming point.
+        If primer.Charge.isInBlast() AndAlso primer.Charge.primerCount = 1 Then
+            MessageBox.Show(My.Resources.UI_Strings.str_Error_ChargeInBlastNeedsAtLeaveOnePrimingPoint, My.Resources.UI_Strings.str_Error, MessageBoxButtons.OK, MessageBoxIcon.Hand)
+            Exit Sub
+        End If
+
         primer.Charge.primingPoints.Remove(primer)
         m_ring.PrimersManuallyChanged()
 

@@ -37,6 +37,33 @@ Namespace Aegis.MainWindow
             End Using
         End Sub
 
+        <Fact>
+        Public Sub DeletingTheOnlyPrimingPointOfAChargeInABlastIsRefused()
+            Using window As New RibbonWindow()
+                Dim blast As New Global.Aegis.Blast("B1")
+                window.Settings.ActiveProject.ActiveScenario.Blasts.Add(blast)
+                Dim charge = window.RingSet.RingEntities(0).Ring.Holes(1).Charges(0)
+                charge.BlastId = blast.Index
+                charge.primingPoints.Add(New PrimingPoint(1, charge, Nothing, Nothing, 1, 1))
+                Dim view = RingView(window)
+                DirectCast(view.GetType().GetField("primersButton", Flags).GetValue(view), ButtonItem).RaiseClick()
+                view.Refresh()
+                ' The priming point's menu, and its delete entry.
+                Dim menu = RightClick(view, charge.primingPoints(0).Position)
+                Dim delete = DirectCast(GetType(Global.Aegis.HoleLayoutContextMenu).GetField("removePrimingPoints", Flags).GetValue(menu), ButtonItem)
+                Assert.Contains(delete, menu.SubItems.Cast(Of BaseItem)())
+                Dim refusals As New List(Of String)
+                Using ModalDialogs.Answer(Function(f) f.GetType().Name = "MessageBoxForm", Sub(message)
+                                                                                              refusals.Add(message.Text)
+                                                                                              message.Close()
+                                                                                          End Sub)
+                    delete.RaiseClick()
+                End Using
+                Assert.Single(refusals)
+                Assert.Single(charge.primingPoints)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
