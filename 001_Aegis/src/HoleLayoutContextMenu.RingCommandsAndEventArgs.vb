@@ -30,11 +30,10 @@ Partial Public Class HoleLayoutContextMenu
     End Sub
 
     ''' <summary>
-    ''' loc must be in screen coordinates. PointToClient turns it into ctrl's client
-    ''' coordinates, which is what Popup is given here.
+    ''' loc must be in screen coordinates, which is what Popup is given here.
     ''' </summary>
     Public Sub ShowStandalone(ByVal ctrl As Control, ByVal loc As Point, dummy As Boolean)
-        Me.Popup(ctrl.PointToClient(loc))
+        Me.Popup(loc)
     End Sub
 
     Private Sub MoveExistingRings(ByVal a As Object, ByVal b As EventArgs)

@@ -64,6 +64,23 @@ Namespace Aegis.MainWindow
             End Using
         End Sub
 
+        <Fact>
+        Public Sub TheStandaloneMenuOpensAtTheScreenPointGiven()
+            Using window As New RibbonWindow()
+                Dim view = RingView(window)
+                ' The ring's menu, clear of the holes.
+                Dim menu = RightClick(view, New Global.UUBase.Common.Math.Geometry.Point3(-3, 0, 1))
+                Dim at = view.PointToScreen(New Point(30, 30))
+                menu.ShowStandalone(view, at, False)
+                Dim strip = DirectCast(DirectCast(GetType(BaseItem).GetField("View", Flags).GetValue(menu.SubItems(0)), ToolStripItem).Owner, ToolStripDropDown)
+                Try
+                    Assert.Equal(at, strip.Bounds.Location)
+                Finally
+                    strip.Close()
+                End Try
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
