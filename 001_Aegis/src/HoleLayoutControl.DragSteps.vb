@@ -65,9 +65,8 @@ Partial Public Class HoleLayoutControl
                 i += 1
             End While
         End If
-        ' The redrilled hole goes through the chosen pivot but keeps the direction of the hole
-        ' being dragged.
-        dragLine = New Line(point, draggedHole.Direction)
+        ' The redrilled hole goes through the chosen pivot in the direction of the drag line.
+        dragLine = New Line(point, dragLine.Direction)
         ' The Contains check keeps each pivot in the ring's list only once.
         If Not entity.Ring.PivotPoints.Contains(point) Then
             entity.Ring.PivotPoints.Add(point)
