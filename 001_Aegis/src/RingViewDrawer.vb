@@ -105,7 +105,7 @@ Public NotInheritable Class RingViewDrawer
                 End If
                 Dim timing_direction As Integer
 
-                If rotation_angle <= Math.PI AndAlso rotation_angle >= 2 * Math.PI Then
+                If rotation_angle >= Math.PI AndAlso rotation_angle <= 2 * Math.PI Then
                     timing_direction = -1
                 Else
                     timing_direction = 1
