@@ -82,12 +82,11 @@ Public Class MoveRings
     End Sub
 
     Private Sub OkButton_Click(sender As Object, e As EventArgs) Handles OkButton.Click
-        ' When nothing has been applied yet, the move is executed here; the form closes only if
-        ' the command reached Executed status, otherwise it stays open.
+        ' When the current values have not been applied yet, the move is executed here (Execute
+        ' first undoes an earlier applied move); the form closes only if the command reached
+        ' Executed status, otherwise it stays open.
         If Not _applyButtonDisabled Then
-            If _command Is Nothing Then
-                Execute()
-            End If
+            Execute()
             If _command.Status <> UUBase.AbstractUndoableCommand.CommandStatus.Executed Then
                 Exit Sub
             End If

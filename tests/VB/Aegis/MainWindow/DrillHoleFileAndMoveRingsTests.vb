@@ -60,6 +60,25 @@ Namespace Aegis.MainWindow
             End Using
         End Sub
 
+        <Fact>
+        Public Sub OkAfterAnAppliedMoveMovesByTheDistanceTypedSince()
+            Using window As New RibbonWindow()
+                Dim before = window.RingSet.RingEntities.Select(Function(r) r.ReferenceLineParameter).ToList()
+                Dim form = window.Click(Of Global.Aegis.MoveRings)("moveRingsMenuItem")
+                Dim distance = form.Controls.Find("DistanceInputTextBox", True).Single()
+                RingSetCreationTests.TypeInto(distance, "2")
+                DirectCast(form.Controls.Find("ApplyButton", True).Single(), ButtonX).PerformClick()
+                Dim applied = window.RingSet.RingEntities.Select(Function(r, i) r.ReferenceLineParameter - before(i)).ToList()
+                ' A new distance, then OK without Apply: the rings end 5 units from where they were, not 2.
+                RingSetCreationTests.TypeInto(distance, "5")
+                DirectCast(form.Controls.Find("OkButton", True).Single(), ButtonX).PerformClick()
+                Assert.True(form.IsDisposed)
+                For i = 0 To before.Count - 1
+                    Assert.Equal(before(i) + applied(i) * 5 / 2, window.RingSet.RingEntities(i).ReferenceLineParameter, 9)
+                Next
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
