@@ -48,10 +48,10 @@ Public Class MeshVoxelizeState
   Private Sub setSelection(sender As Object, e As UU_CAD.CADViewportControl.SelectionChangedEventArgs)
 
     Dim select_range = Viewport.SelectedCADEntities()
-    ' With no entities nothing happens, more than one throws, and a single entity that is not a
-    ' mesh is ignored.
+    ' With no entities nothing happens, more than one shows a hint to pick a single wireframe, and
+    ' a single entity that is not a mesh is ignored.
     If select_range.Count <> 1 Then
-      If select_range.Count > 1 Then Throw New Exception(My.Resources.UI_Strings.Multi_selection_csv)
+      If select_range.Count > 1 Then Viewport.showHint(My.Resources.UI_Strings.Multi_selection_csv, Nothing, My.Resources.info_24x24, 92)
     ElseIf TypeOf select_range(0) Is AegisMesh Then
       Dim selectedMesh = CType(select_range(0), AegisMesh)
       ' A right press does not select. Right-click ends the state through Click_CAD_Viewport with
