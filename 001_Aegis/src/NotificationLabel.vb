@@ -50,7 +50,10 @@ Public Class NotificationLabel
         End Set
     End Property
 
-    Private _ImageSize As ImageSize
+    ''' <summary>
+    ''' Small, the size of the designer's icon, so an Image set before any ImageSizing picks its icon.
+    ''' </summary>
+    Private _ImageSize As ImageSize = ImageSize.Small
 
     Public Property ImageSizing() As ImageSize
         Get

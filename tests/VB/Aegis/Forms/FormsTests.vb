@@ -151,6 +151,18 @@ Namespace Aegis.Forms
         End Sub
 
         <Fact>
+        Public Sub NotificationLabelShowsTheIconOfAnImageSetBeforeItsSize()
+            Using label As New Global.Aegis.NotificationLabel()
+                Dim text = DirectCast(label.GetType().GetProperty("TextLabel", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(label), DevComponents.DotNetBar.LabelX)
+                Dim designed = text.Image
+                label.Image = Global.Aegis.NotificationLabel.ImageType.Errors
+                ' The error icon replaces the designer's warning icon, at the designer's size.
+                Assert.NotSame(designed, text.Image)
+                Assert.Equal(designed.Size, text.Image.Size)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub ExceptionKeptInAFileIsReadBack()
             Dim handler As Global.Aegis.Common.ExceptionHandler
             Try
