@@ -151,7 +151,7 @@ Namespace Aegis.Forms
         End Sub
 
         <Fact>
-        Public Sub PointPropertiesShowThePointsNameAndVisibilityAndCloseOnOk()
+        Public Sub PointPropertiesShowThePointAndKeepTheNameTypedOnOk()
             Dim settings As New Global.Aegis.GlobalSettings()
             settings.ActiveProject = New AegisProject()
             Dim point As New Global.calmeZo.Aegis.UI.Assets.PointAsset("P1", 1, 2, 3, "stope4.dm", "stope4")
@@ -159,25 +159,25 @@ Namespace Aegis.Forms
             Using form As New Global.Aegis.Forms.Properties_Forms.PointProperties(settings, point)
                 form.Show()
                 Application.DoEvents()
-                Assert.Equal("P1", form.Controls.Find("txtb_name", True).Single().Text)
+                Dim nameBox = form.Controls.Find("txtb_name", True).Single()
+                Assert.Equal("P1", nameBox.Text)
                 Assert.True(DirectCast(form.Controls.Find("SwitchButtonVisible", True).Single(), DevComponents.DotNetBar.Controls.SwitchButton).Value)
+                nameBox.Text = "Survey mark"
                 DirectCast(form.Controls.Find("btn_ok", True).Single(), DevComponents.DotNetBar.ButtonX).PerformClick()
                 Assert.True(form.IsDisposed)
+                Assert.Equal("Survey mark", point.Name)
             End Using
         End Sub
 
         <Fact>
-        Public Sub PointRenamedInItsPropertiesKeepsTheNameTypedOnOk()
-            Dim settings As New Global.Aegis.GlobalSettings()
-            settings.ActiveProject = New AegisProject()
-            Dim point As New Global.calmeZo.Aegis.UI.Assets.PointAsset("P1", 1, 2, 3, "stope4.dm", "stope4")
-            settings.ActiveProject.PointAssets.Add(point)
-            Using form As New Global.Aegis.Forms.Properties_Forms.PointProperties(settings, point)
-                form.Show()
-                Application.DoEvents()
-                form.Controls.Find("txtb_name", True).Single().Text = "Survey mark"
-                DirectCast(form.Controls.Find("btn_ok", True).Single(), DevComponents.DotNetBar.ButtonX).PerformClick()
-                Assert.Equal("Survey mark", point.Name)
+        Public Sub NotificationLabelShowsTheIconOfAnImageSetBeforeItsSize()
+            Using label As New Global.Aegis.NotificationLabel()
+                Dim text = DirectCast(label.GetType().GetProperty("TextLabel", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(label), DevComponents.DotNetBar.LabelX)
+                Dim designed = text.Image
+                label.Image = Global.Aegis.NotificationLabel.ImageType.Errors
+                ' The error icon replaces the designer's warning icon, at the designer's size.
+                Assert.NotSame(designed, text.Image)
+                Assert.Equal(designed.Size, text.Image.Size)
             End Using
         End Sub
 
