@@ -456,8 +456,8 @@ finish:
 					' Rings without a slot have no decks to clean.
 					If _re_.Ring.Slot Is Nothing Then Continue For
 					For Each d In _re_.Ring.Slot.Decks
-						' Only decks whose own BlastId is already -1 get SetAllBlastIDs(-1).
-						If d.BlastId <> -1 Then Continue For
+						' Decks none of whose charges is in a blast are skipped; the others get SetAllBlastIDs(-1).
+						If d.Charges.All(Function(c) c.BlastId = -1) Then Continue For
 						'clear blastid
 						d.SetAllBlastIDs(-1)
 					Next d

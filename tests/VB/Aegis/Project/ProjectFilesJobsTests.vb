@@ -231,6 +231,40 @@ Namespace Aegis.Project
             Assert.Equal(before, _settings.Theme.PlannedHoleOverlaySettings.ShowHoleOverlay)
         End Sub
 
+        ''' <summary>
+        ''' Save a Copy for a release before 77, which keeps no blast on a slot deck: the copy's slot deck leaves its blast,
+        ''' the open project's keeps it.
+        ''' </summary>
+        <Fact>
+        Public Sub CopySavedForAnOlderReleaseTakesTheSlotDecksOutOfTheirBlast()
+            Dim ringSet As New Global.Aegis.RingSet("Stope 1", Global.Aegis.RingSet.SourceType.Generated, referenceLine:=New Global.Aegis.AegisPath({New Global.UUBase.Common.Math.Geometry.Point3(0, -1, 0), New Global.UUBase.Common.Math.Geometry.Point3(0, 10, 0)}, Color.Black, "Drive", ""))
+            _settings.ActiveProject.ActiveScenario.RingSets.Add(ringSet)
+            Dim ring As New Global.UUBase.Common.Core.Ring("R1") With {.plane = New Global.UUBase.Common.Math.Geometry.Plane3(New Global.UUBase.Common.Math.Geometry.Point3(0, 0, 0), New Global.UUBase.Common.Math.Geometry.Vector3(0, 1, 0))}
+            Dim slot As New Global.UUBase.Common.Core.Slot()
+            ring.Slot = slot
+            Dim hole As New Global.UUBase.Common.Core.Hole("S1", New Global.UUBase.Common.Math.Geometry.Polyline({New Global.UUBase.Common.Math.Geometry.Point3(0.5, 0, 0), New Global.UUBase.Common.Math.Geometry.Point3(0.5, 0, 10)}), 0.045)
+            ' The slot's charge fires in the scenario's first blast.
+            Dim charge As New Global.UUBase.Common.Core.Charge(hole.Polyline.CloneSection(2.0, 9.0), New Global.UUBase.Common.Core.Explosive("ANFO", "ANFO", 850, 3.7, Nothing), 0.04) With {.BlastId = 0}
+            hole.Charges.Add(charge)
+            slot.Holes.Add(hole)
+            Dim deck As New Global.UUBase.Common.Core.SlotDeck(2.0, 9.0, slot)
+            deck.Charges.Add(charge)
+            slot.Decks.Add(deck)
+            Call New Global.Aegis.AddRingsToRingsetCommand({New Global.Aegis.RingEntity(ringSet, ring)}, ringSet).Execute()
+
+            Dim file = Path.Combine(_folder, "Copy" & Global.Aegis.ProjectConstants.ProjectFileExtension)
+            Answering(Sub() Command("btn_save_a_copy").RaiseClick(),
+                      Sub(dialog)
+                          Dim releases = Controls(Of ComboBox)(dialog).Single()
+                          releases.SelectedItem = releases.Items.Cast(Of Global.calmeZo.Aegis.Base.Versions.AegisRelease)().Single(Function(r) r.Version = Global.calmeZo.Aegis.Base.Version.Aegis_2021_3)
+                          Press("OK")(dialog)
+                      End Sub,
+                      FileName(file))
+            Assert.Equal(0, deck.BlastId)
+            Dim copy = Global.Aegis.Project.LoadFromFile(file, _main, _settings)
+            Assert.Equal(-1, copy.Scenarios.Single().RingSets.Single().RingEntities.Single().Ring.Slot.Decks.Single().BlastId)
+        End Sub
+
     End Class
 
     ''' <summary>
