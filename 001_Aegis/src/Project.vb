@@ -285,7 +285,9 @@ Partial Public Class Project
                 comp.Project = Me
             Next
             If _ProjectTree IsNot Nothing Then
-                _ProjectTree = Nothing
+                For Each comp As Comparison In e.NewItems
+                    _ProjectTree.add(New ComparisonNode(comp, _GlobalSettings))
+                Next
                 CreateTreeNodes()
             End If
         End If
