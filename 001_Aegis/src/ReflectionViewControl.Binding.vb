@@ -181,18 +181,18 @@ Partial Public Class ReflectionViewControl
     End Sub
 
     ''' <summary>
-    ''' Re-runs the calculations and hands the marker to the chart only when the controller's marker
+    ''' Re-runs the calculations, then hands the marker to the chart only when the controller's marker
     ''' is a different object from the chart's.
     ''' </summary>
     Public Sub UpdateReflectionPoint()
         'Method to set connectivity to updateReflection point
+        ' This runs before the chart check and assignment, so the chart receives whatever marker
+        ' the controller holds after recalculating.
+        Controller.UpdateCalculations()
+
         If Controller.ReflectionPointMarker Is DoubleLogChartControl1.OriginalReflectionPoint Then
             Exit Sub
         End If
-
-        ' This runs before the chart assignment, so the chart receives whatever marker the
-        ' controller holds after recalculating.
-        Controller.UpdateCalculations()
 
         DoubleLogChartControl1.OriginalReflectionPoint = Controller.ReflectionPointMarker
 
