@@ -52,22 +52,22 @@ Partial Public Class ReportEditor
                 Case Report.ReportType.RingSetReport
                     If report_editor.Page.Context = IReportItem.ItemContext.Ring Then
 
-                        If m_RingSet IsNot Nothing Then
-                            Me.btn_next_page.Enabled = printer.TemplateIndex <> m_RingSet.RingEntities.Count - 1
-                        End If
+                        If mRingSet IsNot Nothing Then
+                            Me.btn_next_page.Enabled = printer.TemplateIndex <> mRingSet.RingEntities.Count - 1
 
-                        Me.lbl_ring_browser_index.Text = String.Format(My.Resources.UI_Strings.str_Ring1,
-                                                                    (printer.TemplateIndex + 1).ToString,
-                                                                    m_RingSet.RingEntities.Count.ToString)
+                            Me.lbl_ring_browser_index.Text = String.Format(My.Resources.UI_Strings.str_Ring1,
+                                                                        (printer.TemplateIndex + 1).ToString,
+                                                                        mRingSet.RingEntities.Count.ToString)
+                        End If
 
                     ElseIf report_editor.Page.Context = IReportItem.ItemContext.RingSet Then
 
                         ' A ring set page in a ring set report follows the scenario's active ring
                         ' set instead of browsing. The index is aligned to that ring set and the
                         ' navigation is hidden.
-                        If m_Scenario IsNot Nothing AndAlso m_Scenario.ActiveRingSet IsNot Nothing Then
-                            Dim index As Integer = m_Scenario.RingSets.IndexOf(m_Scenario.ActiveRingSet)
-                            If index >= 0 And index <= m_Scenario.RingSets.Count - 1 Then
+                        If mScenario IsNot Nothing AndAlso mScenario.ActiveRingSet IsNot Nothing Then
+                            Dim index As Integer = mScenario.RingSets.IndexOf(mScenario.ActiveRingSet)
+                            If index >= 0 And index <= mScenario.RingSets.Count - 1 Then
                                 printer.TemplateIndex = index
                             End If
                         End If
@@ -82,22 +82,22 @@ Partial Public Class ReportEditor
                     End If
 
                 Case Report.ReportType.BlastReport
-                    If report_editor.Page.Context = IReportItem.ItemContext.Ring AndAlso m_Blast IsNot Nothing Then
+                    If report_editor.Page.Context = IReportItem.ItemContext.Ring AndAlso mBlast IsNot Nothing Then
 
                         Me.lbl_ring_browser_index.Text = String.Format(My.Resources.UI_Strings.str_Ring1,
                                                                         (printer.TemplateIndex + 1).ToString,
-                                                                        m_Blast.RingEntities.Count.ToString)
-                        Me.btn_next_page.Enabled = printer.TemplateIndex <> m_Blast.RingEntities.Count - 1
+                                                                        mBlast.RingEntities.Count.ToString)
+                        Me.btn_next_page.Enabled = printer.TemplateIndex <> mBlast.RingEntities.Count - 1
 
                         ' In a blast report, ring pages cannot take ring set items.
                         Me.btn_items_ringset.Enabled = False
 
-                    ElseIf report_editor.Page.Context = IReportItem.ItemContext.RingSet AndAlso m_Blast IsNot Nothing Then
+                    ElseIf report_editor.Page.Context = IReportItem.ItemContext.RingSet AndAlso mBlast IsNot Nothing Then
 
                         Me.lbl_ring_browser_index.Text = String.Format(My.Resources.UI_Strings.str_Ring_Set,
                                                                         (printer.TemplateIndex + 1).ToString,
-                                                                        m_Blast.Ringsets.Count.ToString)
-                        Me.btn_next_page.Enabled = printer.TemplateIndex <> m_Blast.Ringsets.Count - 1
+                                                                        mBlast.Ringsets.Count.ToString)
+                        Me.btn_next_page.Enabled = printer.TemplateIndex <> mBlast.Ringsets.Count - 1
 
                         ' Ring set pages in a blast report cannot take ring or slot items.
                         Me.btn_items_ring.Enabled = False
@@ -114,30 +114,30 @@ Partial Public Class ReportEditor
 
                         ' An index greater than the ring set count is pulled back to the last ring
                         ' set. With no ring sets this sets -1.
-                        If printer.TemplateIndex > m_Scenario.RingSets.Count Then
-                            printer.TemplateIndex = m_Scenario.RingSets.Count - 1
+                        If printer.TemplateIndex > mScenario.RingSets.Count Then
+                            printer.TemplateIndex = mScenario.RingSets.Count - 1
                         End If
 
                         Me.lbl_ring_browser_index.Text = String.Format(My.Resources.UI_Strings.str_Ring_Set,
                                                                         (printer.TemplateIndex + 1).ToString,
-                                                                        m_Scenario.RingSets.Count.ToString)
-                        Me.btn_next_page.Enabled = printer.TemplateIndex <> m_Scenario.RingSets.Count - 1
+                                                                        mScenario.RingSets.Count.ToString)
+                        Me.btn_next_page.Enabled = printer.TemplateIndex <> mScenario.RingSets.Count - 1
 
                         ' Blast items are not offered on ring set pages of a scenario report.
                         Me.btn_items_blast.Enabled = False
 
                     ElseIf report_editor.Page.Context = IReportItem.ItemContext.Blast Then
 
-                        If printer.TemplateIndex > m_Scenario.Blasts.Count Then
-                            printer.TemplateIndex = m_Scenario.Blasts.Count - 1
+                        If printer.TemplateIndex > mScenario.Blasts.Count Then
+                            printer.TemplateIndex = mScenario.Blasts.Count - 1
                         End If
 
                         Me.lbl_ring_browser_index.Visible = True
-                        Me.btn_next_page.Enabled = printer.TemplateIndex <> m_Scenario.Blasts.Count - 1
+                        Me.btn_next_page.Enabled = printer.TemplateIndex <> mScenario.Blasts.Count - 1
 
                         Me.lbl_ring_browser_index.Text = String.Format(My.Resources.UI_Strings.str_Blast2,
                                                                     (printer.TemplateIndex + 1).ToString,
-                                                                    m_Scenario.Blasts.Count.ToString)
+                                                                    mScenario.Blasts.Count.ToString)
 
                         ' Ring set items are not offered on blast pages of a scenario report.
                         Me.btn_items_ringset.Enabled = False
@@ -493,13 +493,13 @@ Partial Public Class ReportEditor
                     rpd = New ReportPrintDocument(New Report(Me.printer.Report, _global.ActiveProject))
 
                 Case Report.ReportType.ScenarioReport
-                    rpd = New ReportPrintDocument(New Report(Me.printer.Report, Me.m_Scenario))
+                    rpd = New ReportPrintDocument(New Report(Me.printer.Report, Me.mScenario))
 
                 Case Report.ReportType.RingSetReport
-                    rpd = New ReportPrintDocument(New Report(Me.printer.Report, Me.m_RingSet))
+                    rpd = New ReportPrintDocument(New Report(Me.printer.Report, Me.mRingSet))
 
                 Case Report.ReportType.BlastReport
-                    rpd = New ReportPrintDocument(New Report(Me.printer.Report, Me.m_Blast))
+                    rpd = New ReportPrintDocument(New Report(Me.printer.Report, Me.mBlast))
 
             End Select
 
@@ -511,9 +511,9 @@ Partial Public Class ReportEditor
 
             rpd.Project = _global.ActiveProject
 
-            rpd.Scenario = Me.m_Scenario
-            rpd.RingSet = Me.m_RingSet
-            rpd.Blast = Me.m_Blast
+            rpd.Scenario = Me.mScenario
+            rpd.RingSet = Me.mRingSet
+            rpd.Blast = Me.mBlast
 
             ' The new document shares the editor's printer settings, so the page range set below
             ' also applies to those settings.

@@ -78,6 +78,26 @@ Namespace Aegis.Reports
             End Using
         End Sub
 
+        ''' <summary>The preview of a new scenario template (the editor's preview button) is of the scenario the editor was opened on.</summary>
+        <Fact>
+        Public Sub TemplatePreviewIsOfTheScenarioTheEditorWasOpenedOn()
+            Dim previewed As Global.Aegis.Scenario = Nothing
+            Using window As New MainWindow.RibbonWindow()
+                Dim scenario = window.Settings.ActiveProject.ActiveScenario
+                ReportTemplateJobsTests.InEditor(Sub() ReportTemplateJobsTests.NewTemplate(window).RaiseClick(),
+                                                 Sub(editor)
+                                                     ModalDialogs.Answer(Function(f) TypeOf f Is PrintPreviewDialog,
+                                                                         Sub(preview)
+                                                                             previewed = DirectCast(DirectCast(preview, PrintPreviewDialog).Document, Global.Aegis.ReportPrintDocument).Report(0).Scenario
+                                                                             preview.Close()
+                                                                         End Sub)
+                                                     ReportTemplateJobsTests.EditorItem(editor, "btn_print_preview").RaiseClick()
+                                                 End Sub)
+                Assert.NotNull(scenario)
+                Assert.Same(scenario, previewed)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
