@@ -289,7 +289,11 @@ Partial Public Class ReportEditor
             Me.slider_cad_view.Minimum = CInt(myRatio * 1000)
         End If
 
+        ' The slider only shows the ratio here: its change handler, which writes the value to every
+        ' selected fixed-scale view, is off meanwhile, so views of other ratios keep their scale.
+        RemoveHandler Me.slider_cad_view.ValueChanged, AddressOf slider_cad_view_ValueChanged
         Me.slider_cad_view.Value = CInt(myRatio * 1000)
+        AddHandler Me.slider_cad_view.ValueChanged, AddressOf slider_cad_view_ValueChanged
 
         ' The numeric scale is shown only when every selected CAD view has the same viewport
         ' ratio. Otherwise the alternative text is shown.
@@ -367,7 +371,10 @@ Partial Public Class ReportEditor
             Me.slider_slot_view.Minimum = CInt(myRatio * 1000)
         End If
 
+        ' As for the CAD view slider, showing the ratio writes no scale to the selected views.
+        RemoveHandler Me.slider_slot_view.ValueChanged, AddressOf slider_slot_view_ValueChanged
         Me.slider_slot_view.Value = CInt(myRatio * 1000)
+        AddHandler Me.slider_slot_view.ValueChanged, AddressOf slider_slot_view_ValueChanged
 
         Me.lbl_slot_view_scale.Text = If(mySameRatioDRV.Count = myDRV.Count,
             String.Format(My.Resources.UI_Strings.str_Drawing_Scale, New UUBase.Common.Math.Rounding(UUBase.Common.Math.Rounding.RoundingOptions.Round, 1.0).RoundToString(myRatio)),
