@@ -9,7 +9,7 @@ Partial Public Class RingViewItemAdjacentRingSettingsSection
         Me.inpRingTolerance.DataBindings.Clear()
         ' OnPropertyChanged writes each edit to the settings at once, not only when the control is
         ' validated.
-        Me.inpRingTolerance.DataBindings.Add(New System.Windows.Forms.Binding("Text", Me._settings, "AdjacentRingTolerance", True, DataSourceUpdateMode.OnPropertyChanged))
+        Me.inpRingTolerance.DataBindings.Add(New System.Windows.Forms.Binding("BaseValue", Me._settings, "AdjacentRingTolerance", True, DataSourceUpdateMode.OnPropertyChanged))
         Me.inpRingTolerance.DataBindings.Add(New System.Windows.Forms.Binding("UUValue", Me._settings, "Metric", True, DataSourceUpdateMode.OnPropertyChanged))
         Me.chkShowHoleLabel.DataBindings.Clear()
         Me.chkShowHoleLabel.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me._settings, "ShowHoleLabel", True, DataSourceUpdateMode.OnPropertyChanged))
