@@ -152,10 +152,19 @@ Namespace Aegis.MainWindow
             Assert.Same(second, ringSet.Scenario)
         End Sub
 
+        ''' <summary>
+        ''' The comparison joins the project and the project tree beside the tree's other nodes: a plane's node stays.
+        ''' </summary>
         <Fact>
         Public Sub ComparisonOfTwoBlastsIsAddedToTheProject()
             Dim settings = NewSettings()
             Dim project = settings.ActiveProject
+            Dim cadPlane As New UU_CAD.CADPlane(New Plane3(New Point3(0, 0, 0), New Vector3(0, 0, 1)), Color.Gray, True, 10, 10, New Point3(0, 0, 0), 0)
+            Dim plane As New Global.Aegis.AegisPlane(cadPlane, "Plane 1", "", "", Nothing, Nothing)
+            Call New Global.Aegis.AddPlaneToProjectCommand(project, plane).Execute()
+            Dim tree = project.ProjectTree
+            Application.RaiseIdle(EventArgs.Empty)
+            Assert.Contains(plane, tree.FlatChildren().OfType(Of Global.Aegis.PlaneNode)().Select(Function(n) n.Plane))
             Dim left As New Global.Aegis.Blast("Blast A")
             Dim right As New Global.Aegis.Blast("Blast B")
             project.Scenarios.First().Blasts.Add(left)
@@ -166,30 +175,6 @@ Namespace Aegis.MainWindow
                 Assert.Same(comparison, project.Comparisons.Single())
                 Assert.Equal({left}, comparison.LeftBlasts)
                 Assert.Equal({right}, comparison.RightBlasts)
-            End Using
-        End Sub
-
-        ''' <summary>
-        ''' A comparison added while the project tree is shown joins the tree beside its other nodes: a plane's node stays.
-        ''' </summary>
-        <Fact>
-        Public Sub ComparisonAddedKeepsTheProjectTreesOtherNodes()
-            Dim settings = NewSettings()
-            Dim project = settings.ActiveProject
-            Dim cadPlane As New UU_CAD.CADPlane(New Plane3(New Point3(0, 0, 0), New Vector3(0, 0, 1)), Color.Gray, True, 10, 10, New Point3(0, 0, 0), 0)
-            Dim plane As New Global.Aegis.AegisPlane(cadPlane, "Plane 1", "", "", Nothing, Nothing)
-            Call New Global.Aegis.AddPlaneToProjectCommand(project, plane).Execute()
-            Dim tree = project.ProjectTree
-            Application.RaiseIdle(EventArgs.Empty)
-            Assert.Contains(plane, tree.FlatChildren().OfType(Of Global.Aegis.PlaneNode)().Select(Function(n) n.Plane))
-
-            Dim left As New Global.Aegis.Blast("Blast A")
-            Dim right As New Global.Aegis.Blast("Blast B")
-            project.Scenarios.First().Blasts.Add(left)
-            project.Scenarios.First().Blasts.Add(right)
-            Using form As New Global.Aegis.CreateComparisonForm2(settings)
-                form.SetSelection("A against B", {left}, {right})
-                Dim comparison = form.CreateComparison()
                 Dim nodes = project.ProjectTree.FlatChildren()
                 Assert.Contains(plane, nodes.OfType(Of Global.Aegis.PlaneNode)().Select(Function(n) n.Plane))
                 Assert.Contains(comparison, nodes.OfType(Of Global.Aegis.ComparisonNode)().Select(Function(n) n.Comparison))
