@@ -881,7 +881,7 @@ Partial Public Class ScalarFieldEntity
 
         ' ID
         If saveAsReleaseVersion >= calmeZo.Aegis.Base.Version.Aegis_2023_2 Then
-            bw.Write(pID)
+            bw.Write(If(pID, String.Empty))
         End If
 
         ' Flushed but not disposed, since disposing a BinaryWriter closes outputStream.

@@ -144,18 +144,28 @@ Namespace Aegis.Analysis
             Return settings
         End Function
 
-        ''' <summary>The energy field of a blast as Main's btn_create_field opens the window on the active blast (Klein field).</summary>
+        ''' <summary>
+        ''' The energy field of a blast as Main's btn_create_field opens the window on the active blast (Klein field);
+        ''' the project saved in the current format and opened again keeps it.
+        ''' </summary>
         <Fact>
         Public Sub EnergyFieldOfABlastFallsAwayFromItsCharges()
             Dim blast As Global.Aegis.Blast = Nothing
+            Dim settings As Global.Aegis.GlobalSettings
             Using viewport As New UU_CAD.CADViewportControl()
-                NewSettingsWithEnergyField(viewport, blast)
+                settings = NewSettingsWithEnergyField(viewport, blast)
             End Using
             Dim field = blast.Field
             Dim inPlane = ValueAt(field, New Point3(1, 0, 5.5))
             Dim off = ValueAt(field, New Point3(1, 2, 5.5))
             Assert.True(off > 0 AndAlso inPlane > 2 * off)
             Assert.True(field.MaxValue >= inPlane)
+
+            Dim ms As New IO.MemoryStream()
+            settings.ActiveProject.WriteToStream(ms, Global.calmeZo.Aegis.Base.Version.MostRecent)
+            ms.Position = 0
+            Dim reopened As New AegisProject(ms)
+            Assert.Equal(field.Data, reopened.ActiveScenario.Blasts.Single(Function(b) b.Id = "B1").Field.Data)
         End Sub
 
         ''' <summary>
