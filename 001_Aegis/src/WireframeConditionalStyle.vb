@@ -103,8 +103,8 @@ Public Class WireframeConditionalStyle
       Criteria = copy.Criteria
       SliceVisible = copy.SliceVisible
       ' The source style is passed to this instance's SliceStyle.Load rather than assigned, so
-      ' no SliceStyle change is raised here.
-      SliceStyle.Load(copy.SliceStyle)
+      ' no SliceStyle change is raised here; an instance without one gets a copy of the source's.
+      If SliceStyle Is Nothing Then SliceStyle = copy.SliceStyle?.Clone() Else SliceStyle.Load(copy.SliceStyle)
     End If
   End Sub
 

@@ -91,6 +91,29 @@ Namespace Aegis.Project
             Assert.False(read.ShowAdjacentRingId)
         End Sub
 
+        ''' <summary>
+        ''' A ring view's settings copied with a point rule and a wireframe rule: the copy holds its own rules, criteria
+        ''' and styles alike.
+        ''' </summary>
+        <Fact>
+        Public Sub RingViewSettingsAreCopiedWithTheirPointAndWireframeRules()
+            Dim settings = Global.Aegis.RingViewItemDisplaySettings.DefaultValue()
+            Dim rule = Global.Aegis.Settings.New_Project_Settings.Misc._Settings_Objects.PointRenderSettings.PointConditionalStyle.OverridenSolidBlackPoint()
+            rule.Criteria = "[Name] = 'P1'"
+            settings.AnnotatedPointDisplaySettings.ConditionalStyles.Add(rule)
+            Dim voids As New Global.Aegis.WireframeConditionalStyle(Global.Aegis.AegisMesh.MeshType.Void, Color.Blue, DashStyle.Solid, True)
+            settings.WireframeRenderSettings.ConditionalStyles.Add(voids)
+
+            Dim copy = settings.Clone()
+            Dim copied = copy.AnnotatedPointDisplaySettings.ConditionalStyles.Single()
+            Assert.NotSame(rule.Style, copied.Style)
+            Assert.Equal(rule, copied)
+            Dim copiedVoids = copy.WireframeRenderSettings.ConditionalStyles.Single()
+            Assert.NotSame(voids.SliceStyle, copiedVoids.SliceStyle)
+            Assert.Equal(voids.Criteria, copiedVoids.Criteria)
+            Assert.Equal(Color.Blue.ToArgb(), copiedVoids.SliceStyle.OverriddenPolygonStyle.OutlineColor.ToArgb())
+        End Sub
+
         <Fact>
         Public Sub PivotPointSettingsStartWithNoNameFormatsAndLoadAnother()
             Dim shown As New Global.Aegis.RingViewPivotPointDisplaySettings(True)

@@ -85,15 +85,15 @@ Namespace Settings.New_Project_Settings.Misc._Settings_Objects.PointRenderSettin
         Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
         ''' <summary>
-        ''' Style is loaded in place, not replaced, so this instance must already hold one. A source
-        ''' with no Style leaves it unchanged.
+        ''' Style is loaded in place, not replaced, where this instance already holds one; else it
+        ''' gets a copy of the source's. A source with no Style leaves an existing one unchanged.
         ''' </summary>
         Public Sub Load(item As IBindableObject) Implements IBindableObject.Load
             Dim rule = TryCast(item, PointConditionalStyle)
             If rule Is Nothing Then Return
             Criteria = rule.Criteria
             Visible = rule.Visible
-            Style.Load(rule.Style)
+            If Style Is Nothing Then Style = rule.Style?.Clone() Else Style.Load(rule.Style)
         End Sub
 
         Public Function CloneBindableObject() As IBindableObject Implements IBindableObject.Clone
