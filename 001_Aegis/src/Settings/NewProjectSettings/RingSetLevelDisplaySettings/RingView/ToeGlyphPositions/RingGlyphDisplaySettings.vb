@@ -44,8 +44,8 @@ Namespace Settings.NewProjectSettings.RingSetLevelDisplaySettings.RingView.ToeGl
             ToeGlyphPosition = p.ToeGlyphPosition
         End Sub
 
-        Public Function Clone() As HoleMarkerDisplaySettings
-            Dim newObject As New HoleMarkerDisplaySettings
+        Public Function Clone() As RingGlyphDisplaySettings
+            Dim newObject As New RingGlyphDisplaySettings
             newObject.Load(Me)
             Return newObject
         End Function
