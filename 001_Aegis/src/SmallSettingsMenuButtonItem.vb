@@ -149,7 +149,7 @@ Public Class SmallSettingsMenuButtonItem
             m_useSuperTooltip = value
 
             If m_useSuperTooltip Then
-                SuperTooltip.SetSuperTooltip(Me, New SuperTooltipInfo(My.Resources.UI_Strings.str_Copy, "", My.Resources.UI_Strings.str_Allows_the_user_to_copy_all_of_the_input, My.Resources.clipboard_copy_32x32, Nothing, eTooltipColor.Gray))
+                SuperTooltip.SetSuperTooltip(Me, New SuperTooltipInfo(My.Resources.UI_Strings.str_Settings, "", My.Resources.UI_Strings.str_Allow_the_user_to_change_how_the, My.Resources.settings_options_40x40, Nothing, eTooltipColor.Gray))
             Else
                 SuperTooltip.SetSuperTooltip(Me, Nothing)
             End If
