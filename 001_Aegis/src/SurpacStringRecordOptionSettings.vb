@@ -62,7 +62,7 @@ Partial Public Class SurpacStringRecordOptionSettings
         SurpacStringRecordOptionSettingsController.AddNewDescriptionRow(String.Empty)
     End Sub
     Private Sub DelayButton_Click(sender As Object, e As EventArgs) Handles DelayButton.Click
-        SurpacStringRecordOptionSettingsController.AddNewDescriptionRow("KeywordUserInput.Delay")
+        SurpacStringRecordOptionSettingsController.AddNewDescriptionRow(KeywordParser.KeywordHoleDelays)
     End Sub
     Private Sub AddStopeNameKeywordButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AddStopeNameKeywordButton.Click
         SurpacStringRecordOptionSettingsController.AddNewDescriptionRow(KeywordParser.KeywordStopeName)
@@ -92,7 +92,7 @@ Partial Public Class SurpacStringRecordOptionSettings
         SurpacStringRecordOptionSettingsController.AddNewDescriptionRow(KeywordParser.KeywordCumulativeSegmentLength)
     End Sub
     Private Sub AddSegmentAzimuthKeywordButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AddSegmentAzimuthKeywordButton.Click
-        SurpacStringRecordOptionSettingsController.AddNewDescriptionRow("KeywordUserInput.Azimuth")
+        SurpacStringRecordOptionSettingsController.AddNewDescriptionRow(KeywordParser.KeywordSegmentAzimuth)
     End Sub
     Private Sub AddSegmentDumpKeywordButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AddSegmentDumpKeywordButton.Click
         SurpacStringRecordOptionSettingsController.AddNewDescriptionRow(KeywordParser.KeywordSegmentDip)
