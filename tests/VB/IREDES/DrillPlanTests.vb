@@ -142,6 +142,8 @@ Namespace IREDES
             Assert.Equal(2, bottoms.Count)
             Near(New Point3(5, 16, 1), bottoms(0).Elements().Select(Function(e) Num(e.Value)).ToArray())
             Dim integrity = doc.Root.Elements().Single(Function(e) e.Name.LocalName = "IntegrityData")
+            ' The export time is the document's own time.
+            Assert.Equal(integrity.Elements().Single(Function(e) e.Name.LocalName = "DocTimestamp").Value, doc.Root.Element(main + "ExportTimestamp").Value)
             Dim value = integrity.Elements().Single(Function(e) e.Name.LocalName = "IntegrityValue")
             Dim stamped = value.Value
             value.Value = ""
