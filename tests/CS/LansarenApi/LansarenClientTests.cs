@@ -28,6 +28,12 @@ namespace LansarenApiTests
         }
 
         [Fact]
+        public void DriveRingsAreReadBack()
+        {
+            RunAgainstService(ReadDriveRings);
+        }
+
+        [Fact]
         public void WrongPasswordIsRefused()
         {
             RunAgainstService(SignInWithWrongPassword);
@@ -68,6 +74,17 @@ namespace LansarenApiTests
             Assert.All(holes, h => Assert.Equal(posted.Id, h.RingId));
             var hole = LansarenService.HolesService.GetHoleAsync(holes.Single(h => h.Name == "H1").Id).GetAwaiter().GetResult();
             Assert.Equal(12.5, hole.TargetLength);
+        }
+
+        private static void ReadDriveRings()
+        {
+            LansarenService.AuthenticationService.LoginAsync("driller", "s3cret").GetAwaiter().GetResult();
+            var drive = LansarenService.DriveService.PostDriveAsync(new Drive { Name = "D2", SiteId = 1 }).GetAwaiter().GetResult();
+            LansarenService.RingsService.PostRingAsync(new Ring { Name = "R9", DriveId = drive.Id }).GetAwaiter().GetResult();
+
+            var rings = LansarenService.DriveService.GetDriveRingsAsync(drive.Id).GetAwaiter().GetResult();
+
+            Assert.Equal("R9", rings.Single().Name);
         }
 
         private static void ReadRingWithoutLogger()
@@ -130,6 +147,7 @@ namespace LansarenApiTests
             config.AppSettings.Settings.Add("ExactareRingsUri", "/rings");
             config.AppSettings.Settings.Add("ExactareHolesUri", "/holes");
             config.AppSettings.Settings.Add("ExactareSitesUri", "/sites");
+            config.AppSettings.Settings.Add("ExactareDrivesUri", "/drives");
             config.Save();
 
             var domain = AppDomain.CreateDomain("LansarenClient", null, new AppDomainSetup { ApplicationBase = setup.ApplicationBase, ConfigurationFile = configFile });

@@ -91,7 +91,7 @@ namespace Lansaren.Api.Services
             _logger.ForContext("DriveId", driveId).Information("getting list of all rings on drive");
 
             // create the request
-            var url = $"{LansarenService.ApiUrl}{LansarenService.DrivesUri}/{driveId}";
+            var url = $"{LansarenService.ApiUrl}{LansarenService.DrivesUri}/{driveId}{LansarenService.RingsUri}";
             var request = _authenticationService.CreateAuthenticatedRequestOnResource(Method.GET, url);
 
             // make the request
