@@ -371,16 +371,16 @@ namespace devDept.Geometry
                 ((GBrep.Vertex)brep.Vertices[num3 + j]).Parents[1] = brep.Edges.Length - 1;
                 List<GBrep.OrientedEdge> list3 = new List<GBrep.OrientedEdge>(fac.Loops[fbIndex].Segments);
                 // In a reversed segment the pieces go before the original so the loop still runs
-                // end to start; segIndex advances so each next piece lands after the previous one.
+                // end to start, each next piece before the previous one; in a forward segment
+                // segIndex advances so each next piece lands after the previous one.
                 if (!segment.Sense)
                 {
                     list3.Insert(segIndex, new GBrep.OrientedEdge(brep.Edges.Length - 1, false));
                 }
                 else
                 {
-                    list3.Insert(segIndex + 1, new GBrep.OrientedEdge(brep.Edges.Length - 1, sense: true));
+                    list3.Insert(++segIndex, new GBrep.OrientedEdge(brep.Edges.Length - 1, sense: true));
                 }
-                segIndex++;
                 fac.Loops[fbIndex].Segments = list3.ToArray();
                 array[j] = brep.Edges.Length - 1;
             }
