@@ -889,11 +889,13 @@ namespace devDept.Geometry.Entities
 		{
 			List<IList<PolygonClipper.Contour>> loops = null;
 			double gridTol = grid.mjg();
+			// The clipper's Intersect runs a difference and its Subtract an intersection, so
+			// IntersectContours builds A minus B and DifferenceContours the overlap of A and B.
 			switch (op)
 			{
-				case PolygonClipper.BooleanOp.Difference: loops = DifferenceContours(outerA, holesA, outerB, holesB, grid, gridTol, tol); break;
+				case PolygonClipper.BooleanOp.Difference: loops = IntersectContours(outerA, holesA, outerB, holesB, grid, gridTol, tol); break;
 				case PolygonClipper.BooleanOp.Union: loops = UnionContours(outerA, holesA, outerB, holesB, grid, gridTol, tol); break;
-				case PolygonClipper.BooleanOp.Intersection: loops = IntersectContours(outerA, holesA, outerB, holesB, grid, gridTol, tol); break;
+				case PolygonClipper.BooleanOp.Intersection: loops = DifferenceContours(outerA, holesA, outerB, holesB, grid, gridTol, tol); break;
 			}
 			var result = new List<T>();
 			for (int m = 0; m < loops.Count; m++)
