@@ -114,12 +114,12 @@ Partial Public Class CADViewportControl
 			' This vector points from the target back toward the camera.
 			Dim z As Vector3D = Vector3D.Subtract(CADViewport.ActiveViewport.Camera.Location, CADViewport.ActiveViewport.Camera.Target)
 			Dim x As Vector3D = Vector3D.Cross(z, normal)
-			x.Normalize()
 			' When the camera looks along the Z axis, z is parallel to the up vector and their
 			' cross product is near zero, so world X is used instead.
 			If x.Length < 0.001 Then
 				x = New Vector3D(1, 0, 0)
 			End If
+			x.Normalize()
 			z.Normalize()
 			' Z crossed with X gives the in-plane Y axis, so the plane faces the camera.
 			Dim y As Vector3D = Vector3D.Cross(z, x)

@@ -56,6 +56,25 @@ Namespace CAD
         End Sub
 
         <Fact>
+        Public Sub UnlockedWorkingPlaneOfATopViewLiesAlongWorldXAndY()
+            Using viewport As New CADViewportControl(), form As New Form()
+                form.Controls.Add(viewport)
+                form.Show()
+                ' Looking straight down: pitch of a quarter turn.
+                Dim view = Scene(viewport).ActiveViewport.Camera
+                view.Target = New Point3D(0, 0, 0)
+                view.Distance = 100
+                view.Rotation = New Quaternion(System.Math.PI / 2, 0, 0)
+                viewport.WorkingPlaneLocked = True
+                viewport.WorkingPlaneLocked = False
+
+                Dim plane = viewport.WorkingPlane
+                Assert.Equal(New Double() {1, 0, 0}, plane.UVector.toDoubles().Select(Function(v) System.Math.Round(v, 9)))
+                Assert.Equal(New Double() {0, 1, 0}, plane.VVector.toDoubles().Select(Function(v) System.Math.Round(v, 9)))
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub MeshWrittenToStreamReadsBackWithItsColourAndStyle()
             Dim box As New CADMesh(Global.UUBase.Common.Math.Geometry.Mesh.CreateBox(New Point3(0, 0, 0), New Point3(2, 1, 1)), Color.FromArgb(200, 10, 20, 30))
             box.ReportStyle.OutlineColor = Color.Green
