@@ -79,7 +79,7 @@ Namespace UUIO
                 "0", "LINE", "8", "Walls", "10", "0", "20", "0", "30", "0", "11", "1", "21", "0", "31", "0", "0", "ENDBLK", "0", "ENDSEC",
                 "0", "SECTION", "2", "ENTITIES",
                 "0", "3DFACE", "8", "Walls", "10", "0", "20", "0", "30", "0", "11", "1", "21", "0", "31", "0", "12", "0", "22", "1", "32", "0", "13", "0", "23", "1", "33", "0",
-                "0", "INSERT", "2", "B1", "10", "10", "20", "20", "30", "30",
+                "0", "INSERT", "2", "B1", "10", "10", "20", "20", "30", "30", "44", "2.5", "45", "1.75",
                 "0", "ENDSEC", "0", "EOF"})
             Dim doc As New DXFDocument()
             doc.Read(New MemoryStream(Text.Encoding.ASCII.GetBytes(content)))
@@ -94,6 +94,10 @@ Namespace UUIO
             Dim line = entities.Lines.Single()
             Assert.Equal(New Point3D(10, 20, 30), line.StartPoint)
             Assert.Equal(New Point3D(11, 20, 30), line.EndPoint)
+            ' The insert's array spacings keep their fractions.
+            Dim insert = entities.Inserts.Single()
+            Assert.Equal(2.5, insert.ColumnSpacing)
+            Assert.Equal(1.75, insert.RowSpacing)
         End Sub
 
         <Fact>

@@ -44,8 +44,8 @@ Namespace UU_IO.DXF.Entities
             Rotation = NumberOf(INSERT_ROTATION, 0)
             ColumnCount = CInt(NumberOf(INSERT_COLUMN_COUNT, 1))
             RowCount = CInt(NumberOf(INSERT_ROW_COUNT, 1))
-            ColumnSpacing = CInt(NumberOf(INSERT_COLUMN_SPACING, 0))
-            RowSpacing = CInt(NumberOf(INSERT_ROW_SPACING, 0))
+            ColumnSpacing = NumberOf(INSERT_COLUMN_SPACING, 0)
+            RowSpacing = NumberOf(INSERT_ROW_SPACING, 0)
         End Sub
 
         Private Function NumberOf(group_code As Integer, default_value As Double) As Double
@@ -62,8 +62,8 @@ Namespace UU_IO.DXF.Entities
         Public Property Rotation As Double
         Public Property ColumnCount As Integer
         Public Property RowCount As Integer
-        Public Property ColumnSpacing As Integer
-        Public Property RowSpacing As Integer
+        Public Property ColumnSpacing As Double
+        Public Property RowSpacing As Double
 
         Public Property Polylines As List(Of Polyline)
         Public Property Lines As List(Of Line)
