@@ -122,6 +122,22 @@ Namespace CalteNor
         End Sub
 
         <Fact>
+        Public Sub ListBoxShowsItsValuesInTheUnitOfANewConverter()
+            ' As the split-charge windows' distances from the collar.
+            Dim input As New UnitNumericDisplayDelimitedTextbox()
+            Using form = Host(input)
+                input.Units = New LengthConverter(LengthConverter.IDX_m, LengthConverter.IDX_ft)
+                input.DisplayBaseUnits = False
+                input.Values = New List(Of Double) From {5.0, 12.0}
+                Dim box = input.Controls.OfType(Of UnitNumericDelimitedTextbox)().Single()
+
+                input.Units = New LengthConverter(LengthConverter.IDX_m, LengthConverter.IDX_mm)
+                Assert.Equal("mm", input.Controls.OfType(Of Label)().Single().Text)
+                Assert.Equal("5000;12000", box.Text)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub ColumnShowsTheUnitPickedForItWhileTheGridIsColumnSpecific()
             Dim column As New GridColumnDoubleWithUnits("Length") With {
                 .UnitConverter = New LengthConverter(LengthConverter.IDX_m, LengthConverter.IDX_m),

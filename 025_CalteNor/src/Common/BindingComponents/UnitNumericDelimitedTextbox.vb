@@ -45,12 +45,12 @@ Public Class UnitNumericDelimitedTextbox
     ''' <param name="is_baseunit">Indicates that the new units to set are base units.</param>
     ''' <remarks></remarks>
     Public Sub UpdateUnits(ByVal is_baseunit As Boolean) Implements IUnitDisplay.UpdateUnits
-        ' The text is redrawn only when the flag really changes, so repeated calls with the same
-        ' flag leave the text untouched.
+        ' The text is redrawn also when the flag is unchanged, so a new converter set in Units
+        ' shows the values in its unit.
         If is_baseunit <> Me.DisplayBaseUnits Then  ' if currently displayed units are different from what we want to display
             Me.DisplayBaseUnits = is_baseunit
-            Me.SetText()
         End If
+        Me.SetText()
     End Sub
     ''' <summary>
     ''' Returns ValueList in currently set units.
