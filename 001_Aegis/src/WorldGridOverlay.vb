@@ -89,9 +89,9 @@ Public Class WorldGridOverlay
             Dim BigXStep = If(GridDisplaySettings.XAxisDisplaySettings.AutomaticStepSize, SecondaryStep, GridDisplaySettings.XAxisDisplaySettings.MajorStep * UnitsPerInch)
 
             Dim XRounding As New Rounding(Rounding.RoundingOptions.LeadingZeros, GridDisplaySettings.XAxisDisplaySettings.LabelRounding)
-            ' Tiny steps would make the loops below run almost without end. This return also skips
-            ' the Y axis.
-            If PrimaryStep < 0.000001 Then Return
+            ' Tiny steps, automatic or typed, would make the loops below run almost without end. This
+            ' return also skips the Y axis.
+            If Math.Min(SmallXStep, BigXStep) < 0.000001 Then Return
 
             If GridDisplaySettings.XAxisDisplaySettings.ShowAxis Then
                 Using MinorLinePen As New Pen(GridDisplaySettings.XAxisDisplaySettings.MinorLineStyle.Color, GridDisplaySettings.XAxisDisplaySettings.MinorLineStyle.Thickness) With {.DashStyle = GridDisplaySettings.XAxisDisplaySettings.MinorLineStyle.DashStyle},
@@ -144,6 +144,7 @@ Public Class WorldGridOverlay
             Dim ySmallStep = If(GridDisplaySettings.YAxisDisplaySettings.AutomaticStepSize, PrimaryStep, GridDisplaySettings.YAxisDisplaySettings.StepSize * UnitsPerInch)
             Dim yBigStep = If(GridDisplaySettings.YAxisDisplaySettings.AutomaticStepSize, SecondaryStep, GridDisplaySettings.YAxisDisplaySettings.MajorStep * UnitsPerInch)
             Dim YRounding As New Rounding(Rounding.RoundingOptions.LeadingZeros, GridDisplaySettings.YAxisDisplaySettings.LabelRounding)
+            If Math.Min(ySmallStep, yBigStep) < 0.000001 Then Return
             If GridDisplaySettings.YAxisDisplaySettings.ShowAxis Then
                 Using MinorLinePen As New Pen(GridDisplaySettings.YAxisDisplaySettings.MinorLineStyle.Color, GridDisplaySettings.YAxisDisplaySettings.MinorLineStyle.Thickness) With {.DashStyle = GridDisplaySettings.YAxisDisplaySettings.MinorLineStyle.DashStyle},
                       MajorLinePen As New Pen(GridDisplaySettings.YAxisDisplaySettings.MajorLineStyle.Color, GridDisplaySettings.YAxisDisplaySettings.MajorLineStyle.Thickness) With {.DashStyle = GridDisplaySettings.YAxisDisplaySettings.MajorLineStyle.DashStyle}
