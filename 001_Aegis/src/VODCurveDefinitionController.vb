@@ -58,11 +58,13 @@ Public Class VODCurveDefinitionController
         m_best_fit_manager = best_fit_manager
         m_explosive = explosive
         m_charge_diameters = charge_diameters
-        ' Both subscriptions hold a reference to this controller for as long as the manager and
-        ' the list hold their handlers.
+        ' The subscriptions hold a reference to this controller for as long as the manager, the
+        ' list and the explosive's VOD parameters hold their handlers.
         AddHandler m_best_fit_manager.BestFitCalculated, AddressOf OnBestFitUpdated
 
         AddHandler m_charge_diameters.ListChanged, AddressOf OnChargeDiametersUpdated
+        ' The curve settings and the critical and ideal values are edited in the VOD parameters.
+        AddHandler m_explosive.VODParameters.PropertyChanged, AddressOf OnPropertyChanged
     End Sub
 
     Private Sub OnBestFitUpdated(ByVal sender As Object, ByVal e As EventArgs)

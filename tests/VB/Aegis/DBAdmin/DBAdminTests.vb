@@ -147,6 +147,21 @@ Namespace Aegis.DBAdmin
         End Sub
 
         <Fact>
+        Public Sub VODCurveEditsAreCheckedAndAnnounced()
+            ' The VOD editor's controller, on a copy of the explosive, as the explosive editor's VOD button makes it.
+            Dim explosive = _repository.Explosives.Items.First().Clone()
+            Dim controller As New Global.Aegis.VODCurveDefinitionController(New Global.Aegis.VODBestFitManager(), explosive, New System.ComponentModel.BindingList(Of ExplosiveChargeDiameter)(explosive.ChargeDiameters.ToList()))
+            Dim announced As New List(Of String)
+            AddHandler controller.VODDiameterValuesUpdated, Sub(s, e) announced.Add("diameters")
+            AddHandler controller.VODCurveParametersUpdated, Sub(s, e) announced.Add("curve")
+            ' The editor's critical diameter box writes to the curve: a cleared one is an error.
+            explosive.VODParameters.CriticalDiameter = 0
+            Assert.Equal(Global.UUBase.Common.String.Message.MessageType.ErrorMessage, controller.CriticalAndIdealErrorMessage.TypeOfMessage)
+            explosive.VODParameters.UseMin = True
+            Assert.Equal({"diameters", "curve"}, announced)
+        End Sub
+
+        <Fact>
         Public Sub OutOfRangeValuesAreFlaggedWithTheEditorsMessage()
             Using editor As New Global.Aegis.DBAdmin.Explosive.ExplosiveForm3(_global, _repository.Explosives.Items.First(), _repository.Suppliers, False, False),
                   rockEditor As New Global.Aegis.DBAdmin.Ore.OreForm4(_global, _repository.Rocks.Items.First(), False, False)
