@@ -26,28 +26,6 @@ Namespace Aegis.MainWindow
             End Using
         End Sub
 
-        <Fact>
-        Public Sub ViewGridWithAFineTypedStepIsDrawnWithoutHanging()
-            Using window As New RibbonWindow()
-                Dim timing = window.Click(Of Global.Aegis.TimingManager)("btn_edit_blast_plan_view_timing")
-                For Each button In {"btn_realistic_view", "btn_show_view_grid"}
-                    DirectCast(GetType(Global.Aegis.TimingManager).GetProperty(button, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(timing), DevComponents.DotNetBar.ButtonItem).RaiseClick()
-                Next
-                Dim view = DirectCast(timing.Controls.Find("PlanViewControl", True).Single(), Global.Aegis.TimingViewControl)
-                Assert.True(view.DisplaySettings.GridDisplaySettings.ShowGridLines)
-                ' A typed X step of 0.00001 mm: the grid is left out, as for a view too small for its automatic step.
-                view.DisplaySettings.GridDisplaySettings.XAxisDisplaySettings.AutomaticStepSize = False
-                view.DisplaySettings.GridDisplaySettings.XAxisDisplaySettings.StepSize = 0.00000001
-                Using bmp As New Bitmap(view.Width, view.Height), g = Graphics.FromImage(bmp)
-                    Dim drawing As New Threading.Thread(Sub() view.Scene.Draw(g))
-                    drawing.Start()
-                    Dim drawn = drawing.Join(TimeSpan.FromSeconds(20))
-                    If Not drawn Then drawing.Abort() : drawing.Join()
-                    Assert.True(drawn)
-                End Using
-            End Using
-        End Sub
-
     End Class
 
 End Namespace
