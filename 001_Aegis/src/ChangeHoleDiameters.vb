@@ -26,8 +26,8 @@ Public Class ChangeHoleDiameters
         Dim numholesupdated As Integer = 0
         For Each h As Hole In holes
 
-            ' IsCheckedUnloaded alone applies to every hole, whether loaded or not.
-            If (h.Charges.Count > 0 AndAlso _bulkOpChangeHoleDiameter.IsCheckedLoaded) OrElse _bulkOpChangeHoleDiameter.IsCheckedUnloaded Then
+            ' Loaded holes follow the loaded box, and holes with no charges the unloaded box.
+            If (h.Charges.Count > 0 AndAlso _bulkOpChangeHoleDiameter.IsCheckedLoaded) OrElse (h.Charges.Count = 0 AndAlso _bulkOpChangeHoleDiameter.IsCheckedUnloaded) Then
 
                 ' Example: a diameter of 102 gives a radius of 0.051.
                 h.Radius = nd / 2000.0

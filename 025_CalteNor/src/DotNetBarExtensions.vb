@@ -182,7 +182,7 @@ Public Module DotNetBarExtensions
                                 Dim converted = gobj.UnitConverter.ConvertFromBase(init_value)
                                 result_item = converted.ToString()
                             End If
-                        ElseIf val_cw IsNot Nothing Then
+                        ElseIf val_cw IsNot Nothing AndAlso cell.Value IsNot Nothing Then
                             Dim init_value = CDbl(cell.Value)
                             If val_cw.DisplayUnit = val_cw.UnitConverter.BaseIndex Then
                                 result_item = init_value.ToString()

@@ -42,6 +42,22 @@ Namespace CalteNor
             End Using
         End Sub
 
+        Private Class Reading
+            Public Property Depth As Double?
+        End Class
+
+        <Fact>
+        Public Sub CopiedRowsLeaveTheFieldOfACellWithNoValueEmpty()
+            Dim column As New GridColumnDoubleWithUnits("Depth") With {.DataPropertyName = NameOf(Reading.Depth), .UnitConverter = New LengthConverter(LengthConverter.IDX_m)}
+            Using form As New Form(), grid As New AwesomeSupergrid()
+                form.Controls.Add(grid)
+                form.Show()
+                grid.PrimaryGrid.Columns.Add(column)
+                grid.PrimaryGrid.DataSource = {New Reading() With {.Depth = 5}, New Reading()}.ToList()
+                Assert.Equal({"5", ""}, DotNetBarExtensions.CopyCellsToString(grid.PrimaryGrid, True).Split({Environment.NewLine}, StringSplitOptions.None).Take(2))
+            End Using
+        End Sub
+
     End Class
 
 End Namespace

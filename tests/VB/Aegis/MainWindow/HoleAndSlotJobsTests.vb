@@ -156,6 +156,26 @@ Namespace Aegis.MainWindow
             End Using
         End Sub
 
+        <Fact>
+        Public Sub BulkHoleDiameterForUnloadedHolesLeavesTheChargedHoles()
+            Using window As New RibbonWindow()
+                ' As the ring set's Bulk op command in the project tree opens it (Main.ProjectTreeNodeActions.vb).
+                Dim form As New Global.Aegis.BulkOpForm(window.Settings, Global.Aegis.BulkOpForm.ContextLevel.Stope)
+                window.Main.ShowChildForm(form)
+                Application.DoEvents()
+                DirectCast(form.Controls.Find("cmbSelectOp", True).Single(), Global.CalteNor.EnumerationComboBox).SelectedEnumValue = Global.Aegis.BulkOpForm.BulkOperation.ChangeHoleDiameter
+                Dim panel = RibbonWindow.Inner(Of Global.Aegis.BulkOpChangeHoleDiameter)(form)
+                DirectCast(panel.Controls.Find("cmbHoleDiameter", True).Single(), ComboBox).SelectedIndex = 0
+                DirectCast(panel.Controls.Find("chkUnLoaded", True).Single(), Controls.CheckBoxX).Checked = True
+                For Each row In Project.ProjectFilesJobsTests.Rows(RibbonWindow.Inner(Of Global.Aegis.SelectableRingObjectsTree)(form).Nodes).OfType(Of Global.Aegis.SelectableRingObjectsTree.HoleNode)()
+                    row.Cells(1).SetChecked(CheckState.Checked, DevComponents.AdvTree.eTreeAction.Mouse)
+                Next
+                DirectCast(form.Controls.Find("btnOk", True).Single(), ButtonX).PerformClick()
+                ' Every hole is charged, so none is changed.
+                Assert.All(window.RingSet.RingEntities.SelectMany(Function(r) r.Ring.Holes), Sub(h) Assert.Equal(0.045, h.Radius, 6))
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
